@@ -1,0 +1,631 @@
+Imports System.Data.OleDb
+Imports System.IO
+Partial Public Class AggiornamentoListini
+    Inherits System.Windows.Forms.Form
+
+
+    ''' <summary>
+    ''' Imports a semicolon-delimited file with comma decimals into the staging table through the
+    ''' Jet text driver. It opens and closes the local connection itself.
+    ''' </summary>
+    Private Sub Diesse(ByVal PercorsoFile As String)
+        Dim PATH As String = System.IO.Path.GetDirectoryName(PercorsoFile)
+        Dim DAT As String = System.IO.Path.GetFileName(PercorsoFile)
+        Dim DR As OleDbDataReader
+        Dim RecordCount As Integer
+        Dim mycom As OleDbCommand
+        Dim DA As OleDbDataAdapter
+
+
+        ' The text driver reads schema.ini from the folder that holds the file. AppendAllText
+        ' would add to any old copy, so the old one is deleted first and this import's section is
+        ' written alone.
+        If System.IO.File.Exists(PATH & "\" & "schema.ini") Then
+            System.IO.File.Delete(PATH & "\" & "schema.ini")
+        End If
+
+        ' The section is named after the file so the driver applies it to that file only.
+        ' DecimalSymbol=, makes comma decimals such as 12,50 read as numbers, and rows are split
+        ' on semicolons.
+        System.IO.File.AppendAllText(PATH & "\" & "schema.ini", "[" & DAT & "]" & vbNewLine & _
+                                   "DecimalSymbol=," & vbNewLine & _
+                                  "Format=Delimited(;)")
+
+        ' Open only when closed, so a connection already opened by a caller is not opened twice.
+        If objConnectionLOC.State = ConnectionState.Closed Then
+            objConnectionLOC.Open()
+        End If
+
+        ' The staging table is emptied first, so after an import it holds only this file's rows.
+        Dim sql As Object = ("DELETE * FROM Diesse")
+        mycom = New OleDbCommand(sql, objConnectionLOC)
+        DA = mycom.ExecuteScalar
+
+        ' With the text driver, Data Source is the folder and each file in it is queried as a
+        ' table by its file name. HDR=Yes takes the first row as column names, so that row is not
+        ' counted.
+        Dim xConnection As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & PATH & ";Extended Properties=""text;HDR=Yes;FMT=Delimited(;)""")
+
+        If xConnection.State = ConnectionState.Closed Then
+            xConnection.Open()
+        End If
+
+        Dim NomeFoglio As String = Foglio
+
+        sql = ("SELECT  count(*) FROM " & DAT)
+        Dim mycom2 As New OleDbCommand(sql, xConnection)
+        DR = mycom2.ExecuteReader
+        DR.Read()
+        RecordCount = (DR.Item(0))
+        DR.Close()
+
+        If RecordCount > 0 Then
+            sql = ("SELECT * FROM " & DAT)
+            Dim mycom1 As New OleDbCommand(sql, xConnection)
+            DR = mycom1.ExecuteReader
+            Dim stringa As String = ""
+            Dim Codice As String = ""
+            Dim CODMAR As String = ""
+            Dim D As Date
+            Dim i As Integer
+
+            ' The loop calls Read exactly RecordCount times, relying on the count taken just
+            ' before on the same file.
+            For i = 0 To RecordCount - 1
+                DR.Read()
+
+                ' When the driver has split the row, column 0 holds only the first field and is
+                ' shorter than 20 characters. A longer column 0 means the whole row landed in one
+                ' column, and the Else branch cuts it apart on semicolons.
+                If DR.Item(0).ToString.Length < 20 Then
+                    ' Single quotes are doubled so the value can sit inside the quoted literals of
+                    ' the INSERT below.
+                    CODBAR = DR.Item(0).ToString.TrimEnd(" ").TrimStart(" ").Replace("'", "''")
+                    CODEST = DR.Item(1).ToString.TrimEnd(" ").TrimStart(" ").Replace("'", "''")
+                    Linea = DR.Item(2).ToString.TrimEnd(" ").TrimStart(" ").Replace("'", "''")
+                    ' The model text joins column 3, column 10 and column 9. For example, "AB12",
+                    ' "Black" and "Sun" give "AB12 - Black (Sun)". The Else branch builds the same
+                    ' shape from the same fields.
+                    Modello = DR.Item(3).ToString.TrimEnd(" ").TrimStart(" ").Replace("'", "''") & " - " & DR.Item(10).ToString.TrimEnd(" ").TrimStart(" ").Replace("'", "''") & " (" & DR.Item(9).ToString.TrimEnd(" ").TrimStart(" ").Replace("'", "''") & ")"
+                    Colore = DR.Item(4).ToString.TrimEnd(" ").TrimStart(" ").Replace("'", "''")
+                    Calibro = DR.Item(5).ToString.TrimEnd(" ").TrimStart(" ").Replace("'", "''")
+                    Ponte = DR.Item(6).ToString.TrimEnd(" ").TrimStart(" ").Replace("'", "''")
+                    asta = DR.Item(7).ToString.TrimEnd(" ").TrimStart(" ").Replace("'", "''")
+                    Tipologia = DR.Item(11).ToString.TrimEnd(" ").TrimStart(" ").Replace("'", "''")
+                    PrezzoA = DR.Item(12).ToString.TrimEnd(" ").TrimStart(" ")
+                    ' A purchase price longer than 10 characters has been read back as a
+                    ' date-time. It is rebuilt from the hour and minute: hour 12 and minute 30
+                    ' give "12,30". Minutes are not zero-padded, so minute 5 gives "12,5".
+                    If PrezzoA.Length > 10 Then
+                        D = CDate(PrezzoA)
+                        PrezzoA = D.Hour.ToString & "," & D.Minute.ToString
+                    End If
+                    PrezzoV = DR.Item(13).ToString.TrimEnd(" ").TrimStart(" ").Replace("'", "''")
+
+                Else
+
+                    ' A trailing semicolon is added so the last field has a terminator like every
+                    ' other field. Each field is then read up to the first semicolon and cut off
+                    ' the front of the remaining text.
+                    stringa = DR.Item(0).ToString & ";"
+                    'CODMAR
+                    CODMAR = stringa.Substring(0, stringa.IndexOf(";"))
+                    CODMAR = CODMAR.TrimEnd(" ").TrimStart(" ").Replace("'", "''")
+                    'CODBAR
+                    CODBAR = CODMAR
+                    stringa = stringa.Replace(CODMAR & ";", "")
+                    Codice = stringa.Substring(0, stringa.IndexOf(";"))
+
+
+                    Codice = Codice.TrimEnd(" ").TrimStart(" ").Replace("'", "''")
+                    CODEST = Codice
+                    stringa = stringa.Replace(Codice & ";", "")
+                    'LINEA
+                    Codice = stringa.Substring(0, stringa.IndexOf(";"))
+
+                    Codice = Codice.TrimEnd(" ").TrimStart(" ").Replace("'", "''")
+                    Linea = Codice
+                    stringa = stringa.Replace(Codice & ";", "")
+
+                    'MODELLO
+                    Codice = stringa.Substring(0, stringa.IndexOf(";"))
+
+                    Codice = Codice.TrimEnd(" ").TrimStart(" ").Replace("'", "''")
+                    Modello = Codice
+                    stringa = stringa.Replace(Codice & ";", "")
+
+                    'COLORE
+                    Codice = stringa.Substring(0, stringa.IndexOf(";"))
+
+                    Codice = Codice.TrimEnd(" ").TrimStart(" ").Replace("'", "''")
+                    Colore = Codice
+                    stringa = stringa.Replace(Codice & ";", "")
+
+                    'CALIBRO
+                    Codice = stringa.Substring(0, stringa.IndexOf(";"))
+
+                    Codice = Codice.TrimEnd(" ").TrimStart(" ").Replace("'", "''")
+                    Calibro = Codice
+                    stringa = stringa.Replace(Codice & ";", "")
+
+                    'PONTE
+                    Codice = stringa.Substring(0, stringa.IndexOf(";"))
+
+                    Codice = Codice.TrimEnd(" ").TrimStart(" ").Replace("'", "''")
+                    Ponte = Codice
+                    stringa = stringa.Replace(Codice & ";", "")
+
+                    'ASTA
+                    Codice = stringa.Substring(0, stringa.IndexOf(";"))
+
+                    Codice = Codice.TrimEnd(" ").TrimStart(" ").Replace("'", "''")
+                    asta = Codice
+                    stringa = stringa.Replace(Codice & ";", "")
+                    'PRINTCOD
+                    Codice = stringa.Substring(0, stringa.IndexOf(";"))
+
+                    Codice = Codice.TrimEnd(" ").TrimStart(" ").Replace("'", "''")
+                    stringa = stringa.Replace(Codice & ";", "")
+
+                    'DESCRIZIONE
+                    Codice = stringa.Substring(0, stringa.IndexOf(";"))
+
+                    Codice = Codice.TrimEnd(" ").TrimStart(" ").Replace("'", "''")
+                    Dim Descrizione As String = Codice
+                    stringa = stringa.Replace(Codice & ";", "")
+
+                    'MODELLO & DESCRIZIONE
+                    Codice = stringa.Substring(0, stringa.IndexOf(";"))
+
+                    Codice = Codice.TrimEnd(" ").TrimStart(" ").Replace("'", "''")
+                    Modello = Modello & " - " & Codice & " (" & Descrizione & ")"
+                    stringa = stringa.Replace(Codice & ";", "")
+
+                    'TIPOLOGIA
+                    Codice = stringa.Substring(0, stringa.IndexOf(";"))
+
+                    Codice = Codice.TrimEnd(" ").TrimStart(" ").Replace("'", "''")
+                    Tipologia = Codice
+                    stringa = stringa.Replace(Codice & ";", "")
+
+                    'PREZZO ACQUISTO
+                    Codice = stringa.Substring(0, stringa.IndexOf(";"))
+
+                    Codice = Codice.TrimEnd(" ").TrimStart(" ").Replace("'", "''")
+                    PrezzoA = Codice
+                    stringa = stringa.Replace(Codice & ";", "")
+                    If PrezzoA.Length > 10 Then
+                        D = CDate(PrezzoA)
+                        PrezzoA = D.Hour.ToString & "," & D.Minute.ToString
+                    End If
+
+                    'PREZZO LISTINO
+                    Codice = stringa.Substring(0, stringa.IndexOf(";"))
+
+                    Codice = Codice.TrimEnd(" ").TrimStart(" ").Replace("'", "''")
+                    PrezzoV = Codice
+                    stringa = stringa.Replace(Codice & ";", "")
+
+
+                End If
+
+                ' A price that cannot be read as a number is stored as "0,00" rather than being
+                ' left out.
+                If IsNumeric(PrezzoA) = False Then
+                    PrezzoA = "0,00"
+                End If
+
+                ' Only rows with a numeric barcode are stored, so header, blank or stray rows are
+                ' dropped.
+                If IsNumeric(CODBAR) Then
+                    sql = ("INSERT INTO Diesse (CODBAR,Linea,Modello,Calibro,Ponte,Asta,Colore,Tipologia,CODEST,PrezzoA,PrezzoV,Fornitore) VALUES ('" & CODBAR & "','" & Linea & "','" & Modello & "','" & Calibro & "','" & Ponte & "','" & asta & "','" & Colore & "','" & Tipologia & "','" & CODEST & "','" & PrezzoA & "','" & PrezzoV & "','Diesse')")
+                    Dim mycome As OleDbCommand
+                    mycome = New OleDbCommand(sql, objConnectionLOC)
+                    Dim DA1 As OleDbDataAdapter
+                    DA1 = mycome.ExecuteScalar
+
+                End If
+            Next
+            DR.Close()
+        End If
+
+
+        If xConnection.State = ConnectionState.Open Then
+            xConnection.Close()
+        End If
+
+        ' The local connection is closed here even if it was open on entry.
+        If objConnectionLOC.State = ConnectionState.Open Then
+            objConnectionLOC.Close()
+        End If
+
+        ' The schema.ini is removed again so it does not shape later reads of other files in the
+        ' same folder.
+        If System.IO.File.Exists(PATH & "\" & "schema.ini") Then
+            System.IO.File.Delete(PATH & "\" & "schema.ini")
+        End If
+
+
+    End Sub
+
+    ''' <summary>
+    ''' Clears every supplier's rows from the local Listini table, then resets every date in
+    ''' DateListini. Both steps run only after the user confirms.
+    ''' </summary>
+    Private Sub Button73_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button73.Click
+        If MsgBox("Tutti i listini di tutti i fornitori precedentemente caricati saranno cancellati definitivamente." & vbNewLine & "Procedere?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
+            MsgBox("Operazione avviata. Attendere il messaggio di completamento.", MsgBoxStyle.Information)
+
+
+            Dim mycom As OleDbCommand
+            Dim DA As OleDbDataAdapter
+            If objConnectionLOC.State = ConnectionState.Closed Then
+                objConnectionLOC.Open()
+            End If
+
+            Dim sql As Object = ("DELETE * FROM Listini")
+            mycom = New OleDbCommand(sql, objConnectionLOC)
+            DA = mycom.ExecuteScalar
+
+            ' The local connection is closed before the date update, which uses the other
+            ' connection. Each connection is left closed as it was found.
+            If objConnectionLOC.State = ConnectionState.Open Then
+                objConnectionLOC.Close()
+            End If
+
+            If objConnection.State = ConnectionState.Closed Then
+                objConnection.Open()
+            End If
+            sql = ("UPDATE DateListini SET Data='00000000'")
+            Dim mycomd As OleDbCommand
+            mycomd = New OleDbCommand(sql, objConnection)
+            Dim DAd As OleDbDataAdapter
+            DAd = mycomd.ExecuteScalar
+            If objConnection.State = ConnectionState.Open Then
+                objConnection.Close()
+            End If
+            ' The shown dates are refreshed only after both the delete and the reset have
+            ' finished.
+            CaricaTutteLeDate()
+            MsgBox("Listini Cancellati!")
+
+        End If
+    End Sub
+
+
+    Private Sub BackgroundWorker1_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker1.DoWork
+        WebBrowser1.Navigate("http://luxonline.luxottica.com/webapp/wcs/stores/servlet/LogonForm?storeId=10001&langId=-4")
+        CaricaDatiLuxottica()
+    End Sub
+
+    Private Sub BackgroundWorker2_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker2.DoWork
+        WebBrowser2.Navigate("www.safilo.com/bbs")
+        CaricaDatiSafilo()
+    End Sub
+
+    Private Sub BackgroundWorker3_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker3.DoWork
+        WebBrowser3.Navigate("http://saleseu.marcolin.com")
+        CaricaDatiMarcolin()
+    End Sub
+
+    Private Sub BackgroundWorker4_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker4.DoWork
+        WebBrowser4.Navigate("http://marchon1.com/catalogViewer.nsf/CatalogHome?OpenForm")
+        CaricaDatiMarchon()
+    End Sub
+
+
+    Private Sub BackgroundWorker6_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker6.DoWork
+        WebBrowser6.Navigate("http://www.derigo.com/ita/")
+        CaricaDatiDerigo()
+    End Sub
+
+    Private Sub BackgroundWorker18_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker18.DoWork
+        WebBrowser18.Navigate("http://www.sover.it/")
+        CaricaDatiSover()
+    End Sub
+
+    Private Sub BackgroundWorker7_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker7.DoWork
+        WebBrowser7.Navigate("http://www.fromangroup.it/")
+        CaricaDatiFromangroup()
+    End Sub
+
+    Private Sub BackgroundWorker5_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker5.DoWork
+        WebBrowser5.Navigate("http://www.polar.it/")
+        CaricaDatiPolar()
+    End Sub
+
+    Private Sub BackgroundWorker8_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker8.DoWork
+        WebBrowser8.Navigate("http://www.visibilia.com/")
+        CaricaDatiVisibilia()
+    End Sub
+
+    Private Sub BackgroundWorker9_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker9.DoWork
+        WebBrowser9.Navigate("http://www.allison.it/")
+        CaricaDatiAllison()
+    End Sub
+
+
+    Private Sub BackgroundWorker10_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker10.DoWork
+        WebBrowser10.Navigate("http://congliocchi.it/")
+        CaricaDatiCibavision()
+    End Sub
+
+    Private Sub BackgroundWorker11_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker11.DoWork
+        WebBrowser11.Navigate("http://www.italiaindependent.com/it")
+        CaricaDatiItaliaIndipendent()
+
+    End Sub
+
+    Private Sub BackgroundWorker12_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker12.DoWork
+        WebBrowser12.Navigate("http://www.inottica.com/")
+        CaricaDatiInottica()
+
+    End Sub
+
+    Private Sub BackgroundWorker13_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker13.DoWork
+        WebBrowser13.Navigate("http://www.polaroideyewear.com/it/")
+        CaricaDatiPolaroid()
+    End Sub
+
+
+    Private Sub BackgroundWorker14_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker14.DoWork
+        WebBrowser14.Navigate("http://www.silhouette.com/ch/it/home/")
+        CaricaDatiSilhouette()
+    End Sub
+
+    Private Sub BackgroundWorker15_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker15.DoWork
+        WebBrowser15.Navigate("http://www.vegaoptic.it/")
+        CaricaDatiVega()
+    End Sub
+
+
+    Private Sub BackgroundWorker16_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker16.DoWork
+        WebBrowser16.Navigate("http://www.muller32.it/")
+        CaricaDatiMuller32()
+    End Sub
+
+    Private Sub BackgroundWorker17_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker17.DoWork
+        WebBrowser17.Navigate("http://www.diesseocchiali.com/")
+        CaricaDatiDiesse()
+    End Sub
+
+    Private Sub Button76_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button76.Click
+        ' Opens the page currently shown in the embedded browser in the system's default browser.
+        System.Diagnostics.Process.Start(WebBrowser19.Url.ToString())
+    End Sub
+
+    Private Sub TabPage20_Click(ByVal sender As Object, ByVal e As EventArgs) Handles TabPage20.Click
+
+    End Sub
+
+    Private Sub TabPage20_Enter(ByVal sender As Object, ByVal e As EventArgs) Handles TabPage20.Enter
+        ' Script errors on the page are kept from opening dialog boxes.
+        Me.WebBrowser19.ScriptErrorsSuppressed = True
+        ' The page loads only on the first visit to the tab, while the browser is still
+        ' uninitialized. Later visits keep the page already shown.
+        If WebBrowser19.ReadyState = WebBrowserReadyState.Uninitialized Then
+            ' A second RunWorkerAsync on a busy worker would throw, so the start is skipped while
+            ' it runs.
+            If BackgroundWorker19.IsBusy <> True Then
+                BackgroundWorker19.RunWorkerAsync()
+            End If
+        End If
+    End Sub
+
+    Private Sub BackgroundWorker19_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker19.DoWork
+        WebBrowser19.Navigate("http://www.oakley.it/")
+        CaricaDatiOakley()
+    End Sub
+    Private Sub Button74_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button74.Click
+        OpenFileDialog1.Filter = "DAT (*.dat)|*.dat| All files (*.*)|*.*"
+        If OpenFileDialog1.ShowDialog = System.Windows.Forms.DialogResult.OK Then
+            TextBox51.Text = OpenFileDialog1.FileName
+
+        Else
+            ' A cancelled dialog clears the path, so the import button then refuses to run.
+            TextBox51.Text = ""
+            MsgBox("Nessun File Selezionato", MsgBoxStyle.Exclamation)
+        End If
+    End Sub
+    Private Sub Button75_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button75.Click
+        ' An import starts only with a non-empty path to a file that exists.
+        If TextBox51.Text <> "" And File.Exists(TextBox51.Text) Then
+            ImportaFileOakley()
+        Else
+            MsgBox("Impossibile proseguire! Nessun File Selezionato!", MsgBoxStyle.Exclamation)
+        End If
+    End Sub
+    Private Sub ImportaFileOakley()
+        MsgBox("Aggiornamento Avviato! (l'operazione potrebbe richiedere qualche minuto)" & vbNewLine & "Attendere il messaggio di Fine Aggiornamento.", MsgBoxStyle.Information)
+        ' The staging table is filled before Sostituisci runs, and the date is updated only after
+        ' both calls return.
+        Oakley(TextBox51.Text)
+        Sostituisci("Oakley")
+        AggiornaData("Oakley")
+        MsgBox("Listini Oakley Aggiornati!", MsgBoxStyle.Information)
+    End Sub
+    ''' <summary>
+    ''' Reloads the fixed-width staging table from the file. Only lines with a numeric barcode are
+    ''' inserted.
+    ''' </summary>
+    Private Sub Oakley(ByVal PercorsoFile As String)
+
+
+        If objConnectionLOC.State = ConnectionState.Closed Then
+            objConnectionLOC.Open()
+        End If
+
+        Dim mycom As OleDbCommand
+        Dim DA As OleDbDataAdapter
+
+        ' The staging table is emptied so it reflects only the chosen file.
+        Dim sql As Object = ("DELETE * FROM Oakley")
+        mycom = New OleDbCommand(sql, objConnectionLOC)
+        DA = mycom.ExecuteScalar
+
+        oRead = File.OpenText(PercorsoFile)
+
+
+        While (oRead.Peek() <> -1)
+            stringa = oRead.ReadLine
+
+            ' The first line shorter than 10 characters ends the import. Any lines after it,
+            ' including those after a blank line, are not read.
+            If stringa.Length < 10 Then
+                Exit While
+            End If
+
+            ' Fixed-width layout: barcode at 20 (12 characters), code at 13, model at 32, line at
+            ' 45, colour at 52, bridge at 67, size at 69 and temple at 71. The price fields read
+            ' up to position 97, so a line over 70 characters must be at least 98 long.
+            If stringa.Length > 70 Then
+                CODBAR = stringa.Substring(20, 12)
+                Modello = stringa.Substring(32, 10).ToString.TrimEnd(" ").Replace("'", "''")
+                Colore = stringa.Substring(52, 6).ToString.TrimEnd(" ").Replace("'", "''")
+                Calibro = stringa.Substring(69, 2).ToString.TrimEnd(" ").Replace("'", "''")
+                Ponte = stringa.Substring(67, 2).ToString.TrimEnd(" ").Replace("'", "''")
+                asta = stringa.Substring(71, 3).ToString.TrimEnd(" ").Replace("'", "''")
+                Linea = stringa.Substring(45, 7).ToString.TrimEnd(" ").Replace("'", "''")
+                CODEST = stringa.Substring(13, 7).Replace("'", "''")
+                ' Line and type both come from the same 7 characters starting at 45.
+                Tipologia = stringa.Substring(45, 7).Replace("'", "''")
+                PrezzoV = (stringa.Substring(91, 6) & "," & stringa.Substring(96, 2)).Replace("'", "''")
+                ' The purchase price joins the 6 digits at 83 with the 2 at 90. For example,
+                ' "000120" and "50" give "000120,50".
+                PrezzoA = (stringa.Substring(83, 6) & "," & stringa.Substring(90, 2)).Replace("'", "''")
+
+                If IsNumeric(CODBAR) Then
+                    sql = ("INSERT INTO Oakley (CODBAR,Linea,Modello,Calibro,Ponte,Asta,Colore,Tipologia,CODEST,PrezzoA,PrezzoV,Fornitore) VALUES ('" & CODBAR & "','" & Linea & "','" & Modello & "','" & Calibro & "','" & Ponte & "','" & asta & "','" & Colore & "','" & Tipologia & "','" & CODEST & "','" & PrezzoA & "','" & PrezzoV & "','Oakley')")
+                    Dim mycome As OleDbCommand
+                    mycome = New OleDbCommand(sql, objConnectionLOC)
+                    Dim DA1 As OleDbDataAdapter
+                    DA1 = mycome.ExecuteScalar
+
+                End If
+            End If
+
+        End While
+        ' The reader is closed before the connection so the file handle is released.
+        oRead.Close()
+
+        If objConnectionLOC.State = ConnectionState.Open Then
+            objConnectionLOC.Close()
+        End If
+
+
+    End Sub
+
+    Private Sub Button77_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button77.Click
+        DeleteListini("LuxOttica")
+    End Sub
+
+    ''' <summary>
+    ''' The name must match both the stored Fornitore text and the Listino key in DateListini.
+    ''' Hyphens are removed only for the Fornitore match, not for the Listino match.
+    ''' </summary>
+    Private Sub DeleteListini(ByVal Marca)
+        If MsgBox("Eliminare i listini " & Marca & " attualmente caricati?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
+            Dim mycom As OleDbCommand
+            Dim DA As OleDbDataAdapter
+            If objConnectionLOC.State = ConnectionState.Closed Then
+                objConnectionLOC.Open()
+            End If
+
+            Dim sql As Object = ("DELETE FROM LISTINI WHERE Fornitore='" & Marca.ToString().Replace("-", "") & "'")
+            mycom = New OleDbCommand(sql, objConnectionLOC)
+            DA = mycom.ExecuteScalar
+
+            If objConnectionLOC.State = ConnectionState.Open Then
+                objConnectionLOC.Close()
+            End If
+
+            If objConnection.State = ConnectionState.Closed Then
+                objConnection.Open()
+            End If
+            ' The date lives in the other database, reached through objConnection rather than the
+            ' local connection. The all-zero text marks the list as not loaded.
+            sql = ("UPDATE DateListini SET Data='00000000' WHERE Listino='" & Marca & "'")
+            Dim mycomd As OleDbCommand
+            mycomd = New OleDbCommand(sql, objConnection)
+            Dim DAd As OleDbDataAdapter
+            DAd = mycomd.ExecuteScalar
+            If objConnection.State = ConnectionState.Open Then
+                objConnection.Close()
+            End If
+            ' The shown dates are reloaded so the reset appears at once.
+            CaricaTutteLeDate()
+        End If
+    End Sub
+
+    Private Sub Button78_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button78.Click
+        DeleteListini("Safilo")
+    End Sub
+
+    Private Sub Button79_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button79.Click
+        DeleteListini("Marcolin")
+    End Sub
+
+    Private Sub Button80_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button80.Click
+        DeleteListini("Marchon")
+    End Sub
+
+    Private Sub Button81_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button81.Click
+        DeleteListini("Sover")
+    End Sub
+
+    Private Sub Button82_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button82.Click
+        DeleteListini("DeRigo")
+    End Sub
+
+    Private Sub Button83_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button83.Click
+        DeleteListini("FromaGroup")
+    End Sub
+
+    Private Sub Button84_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button84.Click
+        DeleteListini("Polar")
+    End Sub
+
+    Private Sub Button85_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button85.Click
+        DeleteListini("Visibilia")
+    End Sub
+
+    Private Sub Button86_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button86.Click
+        DeleteListini("Allison")
+    End Sub
+
+    Private Sub Button87_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button87.Click
+        DeleteListini("CibaVision")
+    End Sub
+
+    Private Sub Button88_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button88.Click
+        DeleteListini("ItaliaIndependent")
+    End Sub
+
+    Private Sub Button89_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button89.Click
+        DeleteListini("Inottica")
+    End Sub
+
+    Private Sub Button90_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button90.Click
+        DeleteListini("Polaroid")
+    End Sub
+
+    Private Sub Button91_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button91.Click
+        DeleteListini("Silhouette")
+    End Sub
+
+    Private Sub Button92_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button92.Click
+        DeleteListini("Vega")
+    End Sub
+
+    Private Sub Button93_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button93.Click
+        DeleteListini("Muller32")
+    End Sub
+
+    Private Sub Button94_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button94.Click
+        DeleteListini("Diesse")
+    End Sub
+
+    Private Sub Button95_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button95.Click
+        DeleteListini("Oakley")
+    End Sub
+End Class

@@ -1,0 +1,40 @@
+Imports System.Data.OleDb
+
+Partial Public Class NuovoVolantino
+    Inherits System.Windows.Forms.Form
+
+    'Richiesto da Progettazione Windows Form
+    Private components As System.ComponentModel.IContainer
+    Friend WithEvents TextBox5 As System.Windows.Forms.TextBox
+
+    ''' <summary>
+    ''' The path is read once, when this form is constructed, so Principale.TextBox5 must already
+    ''' hold it; later changes to it are not seen.
+    ''' </summary>
+    Dim objConnection As OleDbConnection = New OleDbConnection( _
+    "Provider=Microsoft.Jet.OLEDB.4.0;" & _
+    "Data Source=" & Principale.TextBox5.Text & ";" & _
+    "Persist Security Info=False")
+    Dim NumPagParziale As Integer = 1
+    Dim STARTC As Integer = 0
+    Dim ENDC As Integer = 0
+    Dim RIGHEfatte As Integer = 0
+    Dim RigheAssegnatePerPagina As Integer = 3
+
+    Public Sub New()
+        InitializeComponent()
+    End Sub
+
+    'Form esegue l'override del metodo Dispose per pulire l'elenco dei componenti.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            ' Kept in Finally so base cleanup runs even if components.Dispose throws.
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+End Class

@@ -1,0 +1,64 @@
+Partial Class Principale
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents DatiPropietarioToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents InvioDatiToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents InvioRapidoToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PictureBox3 As System.Windows.Forms.PictureBox
+    Friend WithEvents ToolStripSeparator37 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents InvioDaXMLToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents InfioDaRegistratoreDiCassaToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator38 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents UtilityFileToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents FattureElettronichePAToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents FattureElettronichePRToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator39 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents VecchieFtPAV11ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents FatturazioneElettRapidaV12ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator40 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripStatusLabel3 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents ToolStripStatusLabel2 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents ToolStripStatusLabel4 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents Label79 As System.Windows.Forms.Label
+    Public WithEvents TextBoxREanagrafica As System.Windows.Forms.TextBox
+    Friend WithEvents ToolStripSeparator42 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripMenuItem67 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem68 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AnagraficaNellaReteToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SincronizzaAnagraficaToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents InventarioCompletoToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator31 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator41 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents VerificaInventarioToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SettimanaleToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MensileToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AnnualeToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator43 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents SincronizzaToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator45 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents CarioPerRemotoToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TextBoxDaCPR As System.Windows.Forms.TextBox
+    Friend WithEvents Label80 As System.Windows.Forms.Label
+    Friend WithEvents ToolStripSeparator44 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents GiftCardToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Label81 As System.Windows.Forms.Label
+    Friend WithEvents TextBoxMagNome As System.Windows.Forms.TextBox
+    Friend WithEvents TextBoxMagID As System.Windows.Forms.TextBox
+    Friend WithEvents Label82 As System.Windows.Forms.Label
+    Friend WithEvents TextBoxPass1Ac As System.Windows.Forms.TextBox
+    Friend WithEvents OpzioniTipologieToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator46 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents Label83 As System.Windows.Forms.Label
+    Friend WithEvents DBOLcorrente As System.Windows.Forms.TextBox
+    Friend WithEvents Label84 As System.Windows.Forms.Label
+    Friend WithEvents ToolStripSeparator47 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents EcommerceToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItemecommerceTemp As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparatorecommrceTemp As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents InserisciCodiceValiditàToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Label85 As System.Windows.Forms.Label
+    Friend WithEvents Label86 As System.Windows.Forms.Label
+    Friend WithEvents TextBoxRinnovo As System.Windows.Forms.TextBox
+    Friend WithEvents CodiceEFReedomToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+
+End Class

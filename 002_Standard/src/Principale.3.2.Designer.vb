@@ -1,0 +1,4 @@
+Partial Class Principale
+    Inherits System.Windows.Forms.Form
+
+End Class

@@ -1,0 +1,598 @@
+Imports System.Data.OleDb
+Imports System.Environment
+
+Imports System.Drawing.Printing
+Imports System.IO.Ports
+
+Partial Public Class SchedaCliente
+    Inherits System.Windows.Forms.Form
+
+    Private Sub ControlloVisibileFatturazione()
+        Button38.Visible = True
+        Label68.Visible = True
+        Label71.Visible = True
+        Label72.Visible = True
+        Label73.Visible = True
+        Label74.Visible = True
+        Label75.Visible = True
+        Label76.Visible = True
+        Label79.Visible = True
+        Label80.Visible = True
+        Label81.Visible = True
+        Label82.Visible = True
+        Label83.Visible = True
+        Label84.Visible = True
+        Label85.Visible = True
+        Label86.Visible = True
+        Label87.Visible = True
+        Label88.Visible = True
+        Label89.Visible = True
+        Label98.Visible = True
+        Label99.Visible = True
+        Label100.Visible = True
+        CheckBox14.Visible = True
+        CheckBox15.Visible = True
+        CheckBox16.Visible = True
+        CheckBox17.Visible = True
+        CheckBox18.Visible = True
+        CheckBox19.Visible = True
+        CheckBox20.Visible = True
+        TextBox55.Visible = True
+        TextBox59.Visible = True
+        TextBox62.Visible = True
+        TextBox65.Visible = True
+        TextBox66.Visible = True
+        TextBox70.Visible = True
+        TextBox77.Visible = True
+        TextBox78.Visible = True
+        TextBox80.Visible = True
+        TextBox81.Visible = True
+        TextBox82.Visible = True
+        TextBox83.Visible = True
+        TextBox89.Visible = True
+        TextBox90.Visible = True
+        ' Each VAT combo gets the same three rates from the main form, with the first one
+        ' selected.
+        ComboBox7.Items.Clear()
+        ComboBox7.Items.Add(Principale.IVA2.Text)
+        ComboBox7.Items.Add(Principale.IVA3.Text)
+        ComboBox7.Items.Add(Principale.IVA4.Text)
+        ComboBox7.SelectedIndex = 0
+        ComboBox7.Visible = True
+        ComboBox8.Items.Clear()
+        ComboBox8.Items.Add(Principale.IVA2.Text)
+        ComboBox8.Items.Add(Principale.IVA3.Text)
+        ComboBox8.Items.Add(Principale.IVA4.Text)
+        ComboBox8.SelectedIndex = 0
+        ComboBox8.Visible = True
+        ComboBox9.Items.Clear()
+        ComboBox9.Items.Add(Principale.IVA2.Text)
+        ComboBox9.Items.Add(Principale.IVA3.Text)
+        ComboBox9.Items.Add(Principale.IVA4.Text)
+        ComboBox9.SelectedIndex = 0
+        ComboBox9.Visible = True
+        ComboBox10.Items.Clear()
+        ComboBox10.Items.Add(Principale.IVA2.Text)
+        ComboBox10.Items.Add(Principale.IVA3.Text)
+        ComboBox10.Items.Add(Principale.IVA4.Text)
+        ComboBox10.SelectedIndex = 0
+        ComboBox10.Visible = True
+        ComboBox11.Items.Clear()
+        ComboBox11.Items.Add(Principale.IVA2.Text)
+        ComboBox11.Items.Add(Principale.IVA3.Text)
+        ComboBox11.Items.Add(Principale.IVA4.Text)
+        ComboBox11.SelectedIndex = 0
+        ComboBox11.Visible = True
+        ComboBox12.Items.Clear()
+        ComboBox12.Items.Add(Principale.IVA2.Text)
+        ComboBox12.Items.Add(Principale.IVA3.Text)
+        ComboBox12.Items.Add(Principale.IVA4.Text)
+        ComboBox12.SelectedIndex = 0
+        ComboBox12.Visible = True
+        ComboBox13.Items.Clear()
+        ComboBox13.Items.Add(Principale.IVA2.Text)
+        ComboBox13.Items.Add(Principale.IVA3.Text)
+        ComboBox13.Items.Add(Principale.IVA4.Text)
+        ComboBox13.SelectedIndex = 0
+        ComboBox13.Visible = True
+
+        PictureBox15.Size = New System.Drawing.Size(5, 916)
+
+
+
+        ' Both branches set the same caption. Only whether Button38 is enabled depends on the main
+        ' form's flag.
+        If Principale.TextBox7.Text <> "NO" Then
+            Button38.Enabled = True
+            Label68.Text = "MODULO FATTURE PLUS (Mod Agg) - FATTURAZIONE RAPIDA"
+        Else
+            Button38.Enabled = False
+            Label68.Text = "MODULO FATTURE PLUS (Mod Agg) - FATTURAZIONE RAPIDA"
+        End If
+
+    End Sub
+    Private Sub riempicampianagrafica()
+        If objConnection.State = ConnectionState.Closed Then
+            objConnection.Open()
+        End If
+        Dim query = "SELECT * FROM Anagrafica WHERE ID=?"
+        Dim objCommand As New OleDbCommand(query, objConnection)
+        objCommand.Parameters.AddWithValue("?", ID)
+        ' The columns are read by position, so this depends on the column order of Anagrafica
+        ' returned by SELECT *.
+        Dim objReader As OleDbDataReader = objCommand.ExecuteReader()
+        objReader.Read()
+        TextBox35.Text = objReader.Item(0)
+        TextBox1.Text = objReader.Item(2).ToString
+        TextBox2.Text = objReader.Item(3).ToString
+        TextBox3.Text = objReader.Item(12).ToString
+        Dim dtpDataNascita As Date = CDate(objReader.Item(5))
+        Dim DataNascita As Date
+        ' Rebuilds the date as month/day/year text and parses it with the current culture. If
+        ' parsing fails, the date as read is kept.
+        If Date.TryParse(dtpDataNascita.Month & "/" & dtpDataNascita.Day & "/" & dtpDataNascita.Year, DataNascita) Then
+            DateTimePicker1.Value = DataNascita
+        Else
+            DateTimePicker1.Value = dtpDataNascita
+        End If
+        TextBox5.Text = objReader.Item(21).ToString
+        TextBox6.Text = objReader.Item(24).ToString
+        TextBox7.Text = objReader.Item(4).ToString
+        TextBox8.Text = objReader.Item(17).ToString
+
+        ' The notes box joins the four note columns, which the save splits again in chunks of 250.
+        TextBox9.Text = objReader.Item(26).ToString & objReader.Item(27).ToString & objReader.Item(28).ToString & objReader.Item(29).ToString
+
+
+        ' Falls back to column 19 when column 18 is empty. On save the value is written to Mail1
+        ' only.
+        TextBox34.Text = objReader.Item(18).ToString
+        If TextBox34.Text = "" Then
+            TextBox34.Text = objReader.Item(19).ToString
+        End If
+        TextBox51.Text = objReader.Item(13).ToString
+        TextBox54.Text = objReader.Item(14).ToString
+
+        objReader.Close()
+
+        query = "SELECT count(*) FROM TessereFidelity WHERE IDCliente=?"
+        Dim objCommand2 As New OleDbCommand(query, objConnection)
+        objCommand2.Parameters.AddWithValue("?", ID.ToString)
+        Dim objReader2 As OleDbDataReader = objCommand2.ExecuteReader()
+        objReader2.Read()
+        Dim conta As Object = objReader2.Item(0)
+        objReader2.Close()
+
+        If conta > 0 Then
+            query = "SELECT Codice FROM TessereFidelity WHERE IDCliente=?"
+            Dim objCommand1 As New OleDbCommand(query, objConnection)
+            objCommand1.Parameters.AddWithValue("?", ID.ToString)
+            Dim objReader1 As OleDbDataReader = objCommand1.ExecuteReader()
+            objReader1.Read()
+            TextBox49.Text = objReader1.Item(0).ToString
+            objReader1.Close()
+        Else
+            generaTessera()
+            TESSERA = 0
+            Label64.ForeColor = Color.Red
+        End If
+
+        If objConnection.State = ConnectionState.Open Then
+            objConnection.Close()
+        End If
+
+
+    End Sub
+    Private Sub Button10_Click(sender As Object, e As EventArgs) Handles Button10.Click
+        copiaDXSX()
+        SuperControlloGrigliaS()
+    End Sub
+    Private Sub copiaDXSX()
+        Dim addsottraxocchio As Double = 0
+        Dim inputValoreAddSottra As String = "0,00"
+
+        inputValoreAddSottra = InputBox("Inserire la quantità da sommare alla Sfera." & vbCr & "(da -10,00 a +10,00)", "Valore : ", "0,00")
+
+        If IsNumeric(inputValoreAddSottra) = False Then
+            inputValoreAddSottra = "0,00"
+        End If
+
+        If inputValoreAddSottra = "" Then
+            inputValoreAddSottra = "0,00"
+        End If
+
+        ' Keeps the sphere offset within [-10,10]. Text that is not numeric counts as 0.
+        If CDbl(inputValoreAddSottra) > 10 Then
+            inputValoreAddSottra = "10"
+        End If
+        If CDbl(inputValoreAddSottra) < -10 Then
+            inputValoreAddSottra = "-10"
+        End If
+
+        addsottraxocchio = CDbl(inputValoreAddSottra)
+
+        For r As Integer = 0 To 2
+            For c As Integer = 0 To 4
+                ' Only column 0, the sphere, gets the offset. The other four columns are copied as
+                ' they are. For example, a right sphere of -2,50 plus 0,75 gives a left sphere of
+                ' -1,75.
+                If c = 0 Then
+                    DataGridView2(c, r).Value = ((DataGridView1(c, r).Value * 1) + addsottraxocchio) * 1
+                Else
+                    DataGridView2(c, r).Value = DataGridView1(c, r).Value
+                End If
+            Next
+        Next
+
+        PictureBox7.Image = PictureBox7.InitialImage
+
+        ' Rebuilds the left-eye line endpoint from the axis in the current row of the copied grid,
+        ' so the diagram matches the new values.
+        Dim A As Double = DataGridView2.Rows(DataGridView2.CurrentCell.OwningRow.Index).Cells(2).Value.ToString
+        Dim OO As Object = Math.Sin(A * Math.PI / 180)
+        Dim AA As Object = Math.Cos(A * Math.PI / 180)
+        Dim ipotetica As Object = Math.Cos(90 * Math.PI / 180)
+
+        ' In mirrored mode the angle becomes 180-A. The cosine is negated and the sine kept, which
+        ' are the cosine and sine of the mirrored angle, with radii 50 and 58.
+        If RadioButton3.Checked Then
+            A = 180 - A
+            AA = AA * (-1)
+            If A = 180 Then
+                OSX = 83
+                OSY = 88
+            Else
+                OSX = 83 + (AA * 50)
+                OSY = 88 - (OO * 58)
+            End If
+        Else
+            If A = 0 Then
+                OSX = 83
+                OSY = 88
+                TextBox43.Text = OSX
+                TextBox44.Text = OSY
+            Else
+                ' For example, A=90 gives about (83,0), the top of the diagram, and A=0 gives the
+                ' centre.
+                OSX = 83 + (AA * 80)
+                OSY = 88 - (OO * 88)
+                TextBox43.Text = OSX
+                TextBox44.Text = OSY
+            End If
+        End If
+    End Sub
+
+
+    Private Sub riempivisita()
+        If objConnection.State = ConnectionState.Closed Then
+            objConnection.Open()
+        End If
+        Dim query = "SELECT count(*) FROM Visite WHERE Cliente=?"
+        Dim objCommand As New OleDbCommand(query, objConnection)
+        objCommand.Parameters.AddWithValue("?", ID)
+        Dim objReader As OleDbDataReader = objCommand.ExecuteReader()
+        objReader.Read()
+        Dim Conta As Integer = objReader.Item(0)
+        objReader.Close()
+
+        ComboBox2.Items.Clear()
+
+        Dim num As Integer
+        If Conta > 0 Then
+            Dim statement2 As String
+            statement2 = "SELECT ID,Data FROM Visite WHERE Cliente=? ORDER BY Data DESC, ora DESC"
+            Dim cmd2 As OleDbCommand = New OleDbCommand(statement2, objConnection)
+            cmd2.Parameters.AddWithValue("?", ID)
+            Dim rdr2 As OleDbDataReader = cmd2.ExecuteReader
+            ComboBox2.Items.Clear()
+            ' Reads exactly the counted number of rows, newest visit first, by date and then time.
+            For num = 0 To Conta - 1
+                rdr2.Read()
+                ComboBox2.Items.Add("N°(" & rdr2.Item(0) & ")")
+            Next
+            ComboBox2.SelectedIndex = ComboBox2.SelectionStart
+            rdr2.Close()
+        Else
+            ' With no visits, Button18 stays disabled.
+            Button18.Enabled = False
+        End If
+
+        If objConnection.State = ConnectionState.Open Then
+            objConnection.Close()
+        End If
+
+    End Sub
+    Private Sub PictureBox6_MouseClick(sender As Object, e As MouseEventArgs) Handles PictureBox6.MouseClick
+        If CheckBox9.Checked Then
+            Dim fascioTop As Double
+
+            If e.Button = Windows.Forms.MouseButtons.Left Then
+                PictureBox6.Image = PictureBox6.InitialImage
+
+                Dim xMouse As Integer = CInt(PictureBox6.PointToClient(MousePosition).X.ToString())
+                Dim yMouse As Integer = CInt(PictureBox6.PointToClient(MousePosition).Y.ToString())
+
+
+                ODX = xMouse
+                ODY = yMouse
+
+                Dim Xo2 As Integer
+                Dim Yo
+
+                Dim Xo
+                Dim Yo2 As Integer
+
+                ' Offsets from the diagram centre (83,88): x is scaled by 80 and y by 88, with y
+                ' flipped so that up is positive. Xo2 and Yo2 end up as plain pixel offsets again.
+                Yo = (ODY - 88) / 88
+                Xo = (ODX - 83) / 80
+
+                Xo2 = Xo * 80
+                Yo2 = -Yo * 88
+
+                Dim vettoreTot As Integer
+
+                vettoreTot = CInt(Math.Sqrt(Math.Pow(Xo2, 2) + Math.Pow(Yo2, 2)))
+
+                ' Acos of x over the rounded length gives 0 to 180 degrees whatever the sign of y,
+                ' so a click below the centre gives the same axis as its mirror above. For
+                ' example, a click at (163,8) gives offsets 80 and 80, a length of 113, and about
+                ' 45 degrees.
+                fascioTop = Math.Acos(Xo2 / vettoreTot) * (180 / Math.PI)
+
+            End If
+
+            ' A right click resets the line to the centre and the axis to 0.
+            If e.Button = Windows.Forms.MouseButtons.Right Then
+                PictureBox6.Image = PictureBox6.InitialImage
+                ODX = 83
+                ODY = 88
+
+                fascioTop = 0
+
+            End If
+
+            ' A zero axis is written as the text "0,00" with a comma decimal, and any other axis
+            ' as a number rounded to 2 places. All three rows get the same axis.
+            If fascioTop = 0 Then
+                DataGridView1.Rows(0).Cells(2).Value = "0,00"
+                DataGridView1.Rows(1).Cells(2).Value = "0,00"
+                DataGridView1.Rows(2).Cells(2).Value = "0,00"
+            Else
+                DataGridView1.Rows(0).Cells(2).Value = Math.Round(fascioTop, 2)
+                DataGridView1.Rows(1).Cells(2).Value = Math.Round(fascioTop, 2)
+                DataGridView1.Rows(2).Cells(2).Value = Math.Round(fascioTop, 2)
+            End If
+        End If
+
+        TextBox4.Text = ODX
+        TextBox45.Text = ODY
+
+    End Sub
+    Private Sub PictureBox7_MouseClick(sender As Object, e As MouseEventArgs) Handles PictureBox7.MouseClick
+        If CheckBox10.Checked Then
+            Dim fascioTop As Double
+
+            If e.Button = Windows.Forms.MouseButtons.Left Then
+                PictureBox7.Image = PictureBox7.InitialImage
+
+                Dim xMouse As Integer = CInt(PictureBox7.PointToClient(MousePosition).X.ToString())
+                Dim yMouse As Integer = CInt(PictureBox7.PointToClient(MousePosition).Y.ToString())
+
+
+                OSX = xMouse
+                OSY = yMouse
+
+                Dim Xo2 As Integer
+                Dim Yo
+
+                Dim Xo
+                Dim Yo2 As Integer
+
+                Yo = (OSY - 88) / 88
+                Xo = (OSX - 83) / 80
+
+                Xo2 = Xo * 80
+                Yo2 = -Yo * 88
+
+                Dim vettoreTot As Integer
+
+                vettoreTot = CInt(Math.Sqrt(Math.Pow(Xo2, 2) + Math.Pow(Yo2, 2)))
+
+                ' Same axis maths as the right eye, from the click offset from (83,88).
+                fascioTop = Math.Acos(Xo2 / vettoreTot) * (180 / Math.PI)
+
+                ' With RadioButton3 on, the left eye's angle is mirrored. For example, 45 becomes
+                ' 135.
+                If RadioButton3.Checked Then
+                    fascioTop = 180 - fascioTop
+                End If
+
+            End If
+
+            If e.Button = Windows.Forms.MouseButtons.Right Then
+                PictureBox7.Image = PictureBox7.InitialImage
+                OSX = 83
+                OSY = 88
+
+                fascioTop = 0
+
+            End If
+
+            If fascioTop = 0 Then
+                DataGridView2.Rows(0).Cells(2).Value = "0,00"
+                DataGridView2.Rows(1).Cells(2).Value = "0,00"
+                DataGridView2.Rows(2).Cells(2).Value = "0,00"
+            Else
+                DataGridView2.Rows(0).Cells(2).Value = Math.Round(fascioTop, 2)
+                DataGridView2.Rows(1).Cells(2).Value = Math.Round(fascioTop, 2)
+                DataGridView2.Rows(2).Cells(2).Value = Math.Round(fascioTop, 2)
+            End If
+        End If
+
+
+        ' The coordinate boxes are updated only in normal mode, not when mirrored.
+        If RadioButton3.Checked Then
+        Else
+            TextBox43.Text = OSX
+            TextBox44.Text = OSY
+        End If
+
+    End Sub
+    ''' <summary>
+    ''' The left-eye line is always drawn from the centre (83,88) to OSX/OSY, so those must be set
+    ''' before the box repaints.
+    ''' </summary>
+    Private Sub PictureBox7_Paint(sender As Object, e As PaintEventArgs) Handles PictureBox7.Paint
+        Dim pen As New Pen(Color.Blue, 3)
+        e.Graphics.DrawLine(pen, 83, 88, OSX, OSY)
+    End Sub
+    Private Sub PictureBox6_Paint(sender As Object, e As PaintEventArgs) Handles PictureBox6.Paint
+        Dim pen As New Pen(Color.Blue, 3)
+        e.Graphics.DrawLine(pen, 83, 88, ODX, ODY)
+
+    End Sub
+
+    Private Sub Button4_Click(sender As Object, e As EventArgs) Handles Button4.Click
+        InsNuovo()
+    End Sub
+    Private Sub InsNuovo()
+        InsCliente.MdiParent = Principale
+        InsCliente.Show()
+        ' chiusura is set before Close, so it already holds 1 while the form is closing.
+        chiusura = 1
+        Me.Close()
+    End Sub
+    Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click
+        Principale.Audio("Modifica")
+        salvamodificheanagarafica()
+        ' The card is saved only while pending, once per form, after the personal data.
+        If TESSERA = 0 Then
+            salvatessera()
+            Label64.ForeColor = Color.Black
+            TESSERA = 1
+        End If
+        ' Sync runs only when the status label reads exactly "Rete On Line ON".
+        If Principale.ToolStripStatusLabel2.Text = "Rete On Line ON" Then
+            SincronizzaAOL.ModClienteAOL(ID)
+        End If
+    End Sub
+    Private Sub salvatessera()
+
+        If objConnection.State = ConnectionState.Closed Then
+            objConnection.Open()
+        End If
+
+        generaTessera()
+
+        ' The state is checked again after generaTessera because the insert needs an open
+        ' connection.
+        If objConnection.State = ConnectionState.Closed Then
+            objConnection.Open()
+        End If
+
+        Dim statement2 As String
+        ' The date literal between # is month/day/year, the order Access SQL expects whatever the
+        ' regional settings.
+        statement2 = "INSERT INTO TessereFidelity (Codice,IDCliente,DataIN,note1,note2,note3,note4) VALUES " _
+        & "(?,?,#" & Date.Today.Month & "/" & Date.Today.Day & "/" & Date.Today.Year & "#,'','','','')"
+        Dim cmd As OleDbCommand = New OleDbCommand(statement2, objConnection)
+        cmd.Parameters.AddWithValue("?", TextBox49.Text)
+        cmd.Parameters.AddWithValue("?", ID.ToString)
+        Dim adp As OleDbDataAdapter = cmd.ExecuteScalar
+
+        If objConnection.State = ConnectionState.Open Then
+            objConnection.Close()
+        End If
+
+    End Sub
+    Private Sub salvamodificheanagarafica()
+        Dim note(3) As String
+        note(0) = ""
+        note(1) = ""
+        note(2) = ""
+        note(3) = ""
+
+        Dim i As Integer = 0
+        Dim LT As Integer
+
+        Dim cmd2 As OleDbCommand
+        Dim adp2 As OleDbDataAdapter
+        Dim statement2 As String
+
+        Dim NominativoPerTabOP As Integer = 0
+
+        Dim testotabindagine As String
+
+        ' Splits the notes into up to four 250-character chunks for Nota1 to Nota4. For example,
+        ' 600 characters give 250, 250, 100 and an empty fourth. Text past 1000 characters is not
+        ' written.
+        For LT = 0 To 3
+            If TextBox9.Text.Length - (250 * LT) > 250 Then
+                note(LT) = TextBox9.Text.Substring(250 * LT, 250)
+            Else
+                note(LT) = TextBox9.Text.Substring(250 * LT, TextBox9.Text.Length - (250 * LT))
+                Exit For
+            End If
+        Next
+
+        If objConnection.State = ConnectionState.Closed Then
+            objConnection.Open()
+        End If
+
+        ' The birth date goes into the statement as month/day/year text and not as a parameter.
+        Dim datanasci As String = "" & DateTimePicker1.Value.Date.Month & "/" & DateTimePicker1.Value.Date.Day & "/" & DateTimePicker1.Value.Date.Year & ""
+
+        statement2 = "UPDATE Anagrafica SET Cognome=?,Nome=?,DomCitta=?,DataNascita='" & datanasci _
+            & "',Tel2=?,Cell1=?,CodiceFiscale=?,Piva=?" _
+            & ",Nota1=?,Nota2=?,Nota3=?,Nota4=?,Mail1=?,DomVia=?" _
+            & ",DomN=? WHERE ID=?"
+
+        ' OLE DB parameters are positional, so each AddWithValue must follow the order of the ?
+        ' marks, ending with ID for the WHERE.
+        cmd2 = New OleDbCommand(statement2, objConnection)
+        cmd2.Parameters.AddWithValue("?", TextBox1.Text)
+        cmd2.Parameters.AddWithValue("?", TextBox2.Text)
+        cmd2.Parameters.AddWithValue("?", TextBox3.Text)
+        cmd2.Parameters.AddWithValue("?", TextBox5.Text)
+        cmd2.Parameters.AddWithValue("?", TextBox6.Text)
+        cmd2.Parameters.AddWithValue("?", TextBox7.Text)
+        cmd2.Parameters.AddWithValue("?", TextBox8.Text)
+        cmd2.Parameters.AddWithValue("?", note(0))
+        cmd2.Parameters.AddWithValue("?", note(1))
+        cmd2.Parameters.AddWithValue("?", note(2))
+        cmd2.Parameters.AddWithValue("?", note(3))
+        cmd2.Parameters.AddWithValue("?", TextBox34.Text)
+        cmd2.Parameters.AddWithValue("?", TextBox51.Text)
+        cmd2.Parameters.AddWithValue("?", TextBox54.Text)
+        cmd2.Parameters.AddWithValue("?", ID)
+        adp2 = cmd2.ExecuteScalar
+
+        If objConnection.State = ConnectionState.Open Then
+            objConnection.Close()
+        End If
+
+        'OPERAZIONI
+        If objConnection.State = ConnectionState.Closed Then
+            objConnection.Open()
+        End If
+
+        testotabindagine = Principale.TextBox6.Text
+
+        ' Logs the change with the name just saved and the user shown on the main form.
+        statement2 = "INSERT INTO Operazioni (Data,Ora,Testo,Utente) VALUES ('" & Now.Date & "','" & Now.Hour & ":" & Now.Minute & "',?,?);"
+        cmd2 = New OleDbCommand(statement2, objConnection)
+        cmd2.Parameters.AddWithValue("?", "Modificati, da scheda, i dati del Cliente: " & TextBox1.Text & " " & TextBox2.Text)
+        cmd2.Parameters.AddWithValue("?", testotabindagine)
+        adp2 = cmd2.ExecuteScalar
+        If objConnection.State = ConnectionState.Open Then
+            objConnection.Close()
+        End If
+
+        MsgBox("I dati del cliente sono stati modificati.")
+    End Sub
+
+
+
+
+End Class

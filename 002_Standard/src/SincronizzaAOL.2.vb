@@ -1,0 +1,256 @@
+Imports System.Data.SqlClient
+Imports System.Data.OleDb
+Imports System.Net.Mail
+Imports System.Security.Cryptography.DESCryptoServiceProvider
+Imports MySql.Data.MySqlClient
+Imports System.Net
+
+Partial Public Class SincronizzaAOL
+    Inherits System.Windows.Forms.Form
+
+    Private Declare Function InternetGetConnectedState Lib "wininet.dll" (ByRef Description As Integer, ByVal ReservedValue As Integer) As Boolean
+
+    Private Sub SincronizzaROL_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+
+    End Sub
+
+    Private Sub SincronizzaROL_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
+
+    End Sub
+
+
+    'estrazione numero lenti DX nel DataBase
+    Function numerolenteDX()
+        Dim TotLenti As Integer = 0
+
+        Dim objCommand As OleDbCommand
+        Dim objReader As OleDbDataReader
+        ' The shared OLE DB connection is closed on exit even if it was already open on entry. A
+        ' caller that holds it open must reopen it afterwards.
+        If objConnection.State = ConnectionState.Closed Then
+            objConnection.Open()
+        End If
+        Dim sSql As String = "SELECT Count(*) FROM LentiOcchialiDX"
+        objCommand = New OleDbCommand(sSql, objConnection)
+        objReader = objCommand.ExecuteReader()
+        ' Count(*) always yields exactly one row, and Read must run before column 0 can be read.
+        objReader.Read()
+        TotLenti = objReader(0)
+        objReader.Close()
+        If objConnection.State = ConnectionState.Open Then
+            objConnection.Close()
+        End If
+        Return TotLenti
+    End Function
+
+    'estrazione numero lenti SX nel DataBase
+    Function numerolenteSX()
+        Dim TotLenti As Integer = 0
+
+        Dim objCommand As OleDbCommand
+        Dim objReader As OleDbDataReader
+        If objConnection.State = ConnectionState.Closed Then
+            objConnection.Open()
+        End If
+        Dim sSql As String = "SELECT Count(*) FROM LentiOcchialiSX"
+        objCommand = New OleDbCommand(sSql, objConnection)
+        objReader = objCommand.ExecuteReader()
+        objReader.Read()
+        TotLenti = objReader(0)
+        objReader.Close()
+        If objConnection.State = ConnectionState.Open Then
+            objConnection.Close()
+        End If
+        Return TotLenti
+    End Function
+
+    'estrazione numero clienti nel DataBase
+    Function numeroclienti()
+        Dim TotLenti As Integer = 0
+
+        Dim objCommand As OleDbCommand
+        Dim objReader As OleDbDataReader
+        If objConnection.State = ConnectionState.Closed Then
+            objConnection.Open()
+        End If
+        Dim sSql As String = "SELECT Count(*) FROM Anagrafica"
+        objCommand = New OleDbCommand(sSql, objConnection)
+        objReader = objCommand.ExecuteReader()
+        objReader.Read()
+        TotLenti = objReader(0)
+        objReader.Close()
+        If objConnection.State = ConnectionState.Open Then
+            objConnection.Close()
+        End If
+        Return TotLenti
+    End Function
+
+    'estrazione numero montature nel DataBase
+    Function numeromontature()
+        Dim TotLenti As Integer = 0
+
+        Dim objCommand As OleDbCommand
+        Dim objReader As OleDbDataReader
+        If objConnection.State = ConnectionState.Closed Then
+            objConnection.Open()
+        End If
+        Dim sSql As String = "SELECT Count(*) FROM Montature"
+        objCommand = New OleDbCommand(sSql, objConnection)
+        objReader = objCommand.ExecuteReader()
+        objReader.Read()
+        TotLenti = objReader(0)
+        objReader.Close()
+        If objConnection.State = ConnectionState.Open Then
+            objConnection.Close()
+        End If
+        Return TotLenti
+    End Function
+
+    'estrazione numero occhiali nel DataBase
+    Function numeroocchiali()
+        Dim TotLenti As Integer = 0
+
+        Dim objCommand As OleDbCommand
+        Dim objReader As OleDbDataReader
+        If objConnection.State = ConnectionState.Closed Then
+            objConnection.Open()
+        End If
+        Dim sSql As String = "SELECT Count(*) FROM Occhiali"
+        objCommand = New OleDbCommand(sSql, objConnection)
+        objReader = objCommand.ExecuteReader()
+        objReader.Read()
+        TotLenti = objReader(0)
+        objReader.Close()
+        If objConnection.State = ConnectionState.Open Then
+            objConnection.Close()
+        End If
+        Return TotLenti
+    End Function
+
+
+    Private Sub ConnessioneInternet()
+        Dim Stato As Integer
+        ' Stato receives the connection flags by reference, and StatoInternet keeps them for the
+        ' check in sincronizza.
+        Connessione = InternetGetConnectedState(Stato, 0)
+        StatoInternet = Stato
+    End Sub
+
+
+    Private Sub sincronizza()
+        ' RunWorkerAsync throws InvalidOperationException if the worker is already running, so a
+        ' second request only shows a message.
+        If Me.BackgroundWorker1.IsBusy <> True Then
+            ConnessioneInternet()
+            ' Sync starts only when Principale.TextBoxInternetCheck holds "1", the API call
+            ' returned True and the reported state is one of the four listed values. Any other
+            ' state counts as offline and closes the form. VB "And" evaluates every operand, so
+            ' all three tests always run.
+            If Principale.TextBoxInternetCheck.Text = "1" And Connessione = True And (StatoInternet = 81 Or StatoInternet = 18 Or StatoInternet = 82 Or StatoInternet = 86) Then
+                ' Start the asynchronous operation.
+                MsgBox("Sincronizzazione Avviata")
+                Me.BackgroundWorker1.RunWorkerAsync()
+            Else
+                MsgBox("Nessuna connessione Internet!", MsgBoxStyle.Critical)
+                Me.Close()
+            End If
+        Else
+            MsgBox("Il processo di Sincronizzaizone è in esecuzione.", MsgBoxStyle.Information)
+        End If
+    End Sub
+
+
+
+
+    ''' <summary>
+    ''' Clears every online table for this shop, table by table, in the order below. ProgressBar2
+    ''' moves in fixed steps per group of tables, not per row.
+    ''' </summary>
+    Private Sub azzeraOnLine()
+        AzzeraTabellaOnLine("Anagrafica")
+        AzzeraTabellaOnLine("Scheda21Punti")
+        ProgressBar2.Value = 10
+        AzzeraTabellaOnLine("ProvaLAC1")
+        AzzeraTabellaOnLine("ProvaLAC2")
+        AzzeraTabellaOnLine("ProvaLAC3")
+        AzzeraTabellaOnLine("ProvaLAC4")
+        AzzeraTabellaOnLine("ProvaLAC5")
+        AzzeraTabellaOnLine("ProvaLAC6")
+        ProgressBar2.Value = 20
+        AzzeraTabellaOnLine("LentineScheda")
+        ProgressBar2.Value = 30
+        AzzeraTabellaOnLine("Visite")
+        ProgressBar2.Value = 40
+        AzzeraTabellaOnLine("Occhiali")
+        AzzeraTabellaOnLine("Montature")
+        AzzeraTabellaOnLine("LentiOcchialiDX")
+        AzzeraTabellaOnLine("LentiOcchialiSX")
+        ProgressBar2.Value = 50
+        AzzeraTabellaOnLine("DettaglioMontatura")
+        AzzeraTabellaOnLine("DettaglioLenteDX")
+        AzzeraTabellaOnLine("DettaglioLenteSX")
+        ProgressBar2.Value = 60
+        AzzeraTabellaOnLine("Privacy")
+        ProgressBar2.Value = 70
+        AzzeraTabellaOnLine("TessereFidelity")
+        ProgressBar2.Value = 100
+    End Sub
+
+    Private Sub AzzeraTabellaOnLine(ByVal NomeTabella As String)
+        ' Each table opens and closes the connection on its own, and no transaction spans the
+        ' calls. A failure part way leaves the earlier tables already emptied online.
+        If objConnection2.State = ConnectionState.Closed Then
+            objConnection2.Open()
+        End If
+        Dim sSql
+        ' Table names cannot be bound as parameters, so the name is joined from the base name,
+        ' "OL" and IDRete. For "Anagrafica" with IDRete "12" the target is `AnagraficaOL12`. Only
+        ' rows whose NomeLocale matches this shop are deleted, so other shops' rows in the same
+        ' table stay.
+        sSql = "DELETE FROM `" & NomeTabella & "OL" & IDRete & "` WHERE `NomeLocale`=@NomeLocale"
+
+        Dim objCmd As MySqlCommand
+        objCmd = New MySqlCommand(sSql, objConnection2)
+        objCmd.Parameters.AddWithValue("@NomeLocale", NomeLocale)
+        Dim sda As MySqlDataAdapter
+        sda = objCmd.ExecuteScalar()
+        If objConnection2.State = ConnectionState.Open Then
+            objConnection2.Close()
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Anagrafica, Montature, Occhiali, both lens tables and DettaglioMontatura use their own
+    ''' routines; the other tables share sincronizzaTabellaOnLine.
+    ''' </summary>
+    Private Sub RiempiOnLine()
+        sincronizzaAnagraficaOnLine("Anagrafica")
+        sincronizzaTabellaOnLine("Visite")
+        sincronizzaTabellaOnLine("Scheda21Punti")
+        sincronizzaTabellaOnLine("Privacy")
+        sincronizzaTabellaOnLine("LentineScheda")
+        sincronizzaTabellaOnLine("ProvaLAC1")
+        ' ProgressBar7 tracks only the six ProvaLAC tables and rises 15 per table. The last one
+        ' sets it to 100 rather than 90.
+        ProgressBar7.Value = 15
+        sincronizzaTabellaOnLine("ProvaLAC2")
+        ProgressBar7.Value = 30
+        sincronizzaTabellaOnLine("ProvaLAC3")
+        ProgressBar7.Value = 45
+        sincronizzaTabellaOnLine("ProvaLAC4")
+        ProgressBar7.Value = 60
+        sincronizzaTabellaOnLine("ProvaLAC5")
+        ProgressBar7.Value = 75
+        sincronizzaTabellaOnLine("ProvaLAC6")
+        ProgressBar7.Value = 100
+        sincronizzaMontatureOnLine("Montature")
+        sincronizzaOcchialiOnLine("Occhiali")
+        sincronizzaLentiDXOnLine("LentiOcchialiDX")
+        sincronizzaLentiSXOnLine("LentiOcchialiSX")
+        sincronizzaDettMontOnLine("DettaglioMontatura")
+        sincronizzaTabellaOnLine("DettaglioLenteDX")
+        sincronizzaTabellaOnLine("DettaglioLenteSX")
+        sincronizzaTabellaOnLine("TessereFidelity")
+    End Sub
+
+End Class

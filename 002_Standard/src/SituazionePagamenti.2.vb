@@ -1,0 +1,108 @@
+Imports System.Data.OleDb
+Imports System.Drawing.Printing
+
+Public Class SituazionePagamenti
+    Private objConnection As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Principale.TextBox5.Text & ";Persist Security Info=False")
+    Private ID As Integer
+    Private Cliente As String
+
+    Private Sub SituazionePagamenti_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        ID = Int(SchedaCliente.TextBox35.Text)
+        Cliente = (SchedaCliente.TextBox1.Text & " " & SchedaCliente.TextBox2.Text).Replace("'", "''")
+
+        caricalista()
+    End Sub
+
+    Private Sub caricalista()
+        If objConnection.State = ConnectionState.Closed Then objConnection.Open()
+        Dim strSQL As String
+        Dim objCommand As OleDb.OleDbCommand
+        Dim objReader As OleDb.OleDbDataReader
+        Dim dato As Integer
+        Dim Dataprov As Date
+        Dim Dataprov2 As Date
+        DataGridView4.Rows.Clear()
+        strSQL = "SELECT count(*) FROM Scadenzario WHERE Cliente=" & ID & ""
+        objCommand = New OleDb.OleDbCommand(strSQL, objConnection)
+        objReader = objCommand.ExecuteReader()
+        objReader.Read()
+        dato = objReader.Item(0)
+        objReader.Close()
+        If dato > 0 Then
+            ' Rows.Add with an Integer adds that many empty rows at once, so the loop below can
+            ' fill them by index. The grid ends up with exactly dato rows.
+            DataGridView4.Rows.Add(dato)
+            If dato > 1 Then
+                Label5.Text = dato & " elementi trovati"
+            Else
+                Label5.Text = "1 elemento trovato"
+            End If
+            strSQL = "SELECT * FROM Scadenzario WHERE Cliente=" & ID & ""
+            objCommand = New OleDb.OleDbCommand(strSQL, objConnection)
+            objReader = objCommand.ExecuteReader()
+            ' The second query must return at least as many rows as the count, because each pass
+            ' reads one record into row i.
+            For i = 0 To dato - 1
+                objReader.Read()
+                DataGridView4.Rows(i).Cells(0).Value = objReader.Item(0)
+                DataGridView4.Rows(i).Cells(1).Value = objReader.Item(4)
+                Dataprov = objReader.Item(1)
+                ' Scadenza comes from field 1 and goes to column 3. Day and month have no leading
+                ' zeros.
+                DataGridView4.Rows(i).Cells(3).Value = Dataprov.Date.Day & "/" & Dataprov.Date.Month & "/" & Dataprov.Date.Year
+                Dataprov2 = objReader.Item(10)
+                ' Immissione comes from field 10 and goes to column 2, ahead of Scadenza in the
+                ' grid.
+                DataGridView4.Rows(i).Cells(2).Value = Dataprov2.Date.Day & "/" & Dataprov2.Date.Month & "/" & Dataprov2.Date.Year
+                ' Fields 6 to 9 are joined with no separator. ToString turns a DBNull into an
+                ' empty string.
+                DataGridView4.Rows(i).Cells(4).Value = objReader.Item(6).ToString & objReader.Item(7).ToString & objReader.Item(8).ToString & objReader.Item(9).ToString
+
+                ' Only "S" in field 11 makes the whole row green. Any other value makes it red.
+                If objReader.Item(11) = "S" Then
+                    For clmnIdx As Integer = 0 To 4
+                        DataGridView4(clmnIdx, i).Style.ForeColor = Color.Green
+                    Next
+                Else
+                    For clmnIdx As Integer = 0 To 4
+                        DataGridView4(clmnIdx, i).Style.ForeColor = Color.Red
+                    Next
+                End If
+            Next
+            objReader.Close()
+        Else
+            Label5.Text = "Nessun elemento trovato"
+        End If
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
+    End Sub
+    Private Sub ComboBox1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+        e.Handled = True
+    End Sub
+    Private Sub ComboBox1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    End Sub
+
+    Private Sub DataGridView4_CellContentClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView4.CellContentClick
+
+    End Sub
+
+    Private Sub DataGridView4_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles DataGridView4.MouseClick
+        On Error GoTo ErrorHandle
+        ' The left button is required, and the details come from the current row, not from the
+        ' clicked point.
+        If e.Button = Windows.Forms.MouseButtons.Left And DataGridView4.Rows.Count > 0 Then
+            TextBox1.Text = DataGridView4.Rows((DataGridView4.CurrentRow.Index)).Cells(1).Value.ToString()
+            TextBox2.Text = DataGridView4.Rows((DataGridView4.CurrentRow.Index)).Cells(2).Value
+            TextBox3.Text = DataGridView4.Rows((DataGridView4.CurrentRow.Index)).Cells(3).Value
+            TextBox9.Text = DataGridView4.Rows((DataGridView4.CurrentRow.Index)).Cells(4).Value.ToString()
+        End If
+        Exit Sub
+' Any error in the handler shows a message and appends one line to Error.log in the program
+' folder.
+ErrorHandle:
+        MsgBox("Unexpected error" + Err.Number.ToString + " in Form " & Me.Name.ToString + vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
+        System.IO.File.AppendAllText(Application.StartupPath & "\Error.log", Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
+    End Sub
+    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
+    End Sub
+
+End Class

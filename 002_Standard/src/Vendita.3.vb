@@ -1,0 +1,460 @@
+Imports MySql.Data.MySqlClient
+Imports MySql.Data
+Imports excel = Microsoft.Office.Interop.Excel
+Imports System.IO
+Partial Public Class Vendita
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents TextBox15 As System.Windows.Forms.TextBox
+    Friend WithEvents Label16 As System.Windows.Forms.Label
+    Friend WithEvents Label15 As System.Windows.Forms.Label
+    Friend WithEvents RadioButton2 As System.Windows.Forms.RadioButton
+    Friend WithEvents Button1 As System.Windows.Forms.Button
+    Friend WithEvents TextBox26 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox12 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox11 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox10 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox8 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox7 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox6 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox5 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox3 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox17 As System.Windows.Forms.TextBox
+    Friend WithEvents ComboBox3 As System.Windows.Forms.ComboBox
+
+    ''' <summary>
+    ''' Looks up the product by barcode or internal code, whichever radio button is checked, and
+    ''' fills the detail boxes from the matching Merce row. When nothing matches it calls canc2
+    ''' instead.
+    ''' </summary>
+    Private Sub riempicampidamerce()
+        If objConnection.State = ConnectionState.Closed Then
+            objConnection.Open()
+        End If
+        Dim strSQL As String
+        Dim conteggio As Integer
+        Dim condizione1 As String
+        Dim valore1 As String
+
+        If RadioButton1.Checked = True Then
+            condizione1 = "CODBAR=?"
+            valore1 = TextBox1.Text
+        Else : condizione1 = "CODINT=?"
+            valore1 = TextBox2.Text
+        End If
+
+        strSQL = "SELECT count(*) FROM Merce WHERE " & condizione1
+        Dim objCmd As New OleDb.OleDbCommand(strSQL, objConnection)
+        objCmd.Parameters.AddWithValue("?", valore1)
+        Dim myReader As OleDb.OleDbDataReader = objCmd.ExecuteReader()
+        myReader.Read()
+        conteggio = (myReader(0))
+        myReader.Close()
+
+        ' The count is read first so the detail reader is only read when a row exists. With
+        ' duplicate codes, only the first returned row is used.
+        If conteggio > 0 Then
+            ' SELECT * is read by column position, so reordering the Merce columns shifts the
+            ' value every box receives.
+            strSQL = "SELECT * FROM Merce WHERE " & condizione1
+            Dim objCmd2 As New OleDb.OleDbCommand(strSQL, objConnection)
+            objCmd2.Parameters.AddWithValue("?", valore1)
+            Dim myReader2 As OleDb.OleDbDataReader = objCmd2.ExecuteReader()
+            myReader2.Read()
+
+            TextBox17.Text = (myReader2(0))
+            ' Fills whichever code box was not searched: column 1 goes to the barcode box and
+            ' column 2 to the internal-code box.
+            If RadioButton2.Checked = True Then TextBox1.Text = myReader2(1).ToString Else : TextBox2.Text = myReader2(2).ToString
+            TextBox3.Text = myReader2(3).ToString
+            TextBox4.Text = myReader2(4).ToString
+            TextBox5.Text = myReader2(5).ToString
+            TextBox6.Text = myReader2(6).ToString
+            TextBox7.Text = myReader2(7).ToString
+            TextBox8.Text = myReader2(8).ToString
+            TextBox9.Text = myReader2(9).ToString
+
+            ' Column 0 is the product ID. This expects a Materiale row for the product and takes
+            ' the suggested tax rate from the first one.
+            strSQL = "SELECT IVACONSIGLIATA FROM Materiale WHERE Merce=" & myReader2(0)
+            Dim objCmd4 As New OleDb.OleDbCommand(strSQL, objConnection)
+            Dim myReader4 As OleDb.OleDbDataReader = objCmd4.ExecuteReader()
+            myReader4.Read()
+            TextBox19.Text = myReader4(0).ToString
+            myReader4.Close()
+
+            TextBox10.Text = myReader2(10).ToString
+            TextBox11.Text = myReader2(11).ToString
+            TextBox12.Text = myReader2(12).ToString
+
+            ' Columns 13 to 16 are joined with no separator.
+            TextBox26.Text = myReader2(13).ToString & myReader2(14).ToString & myReader2(15).ToString & myReader2(16).ToString
+
+            TextBox15.Text = myReader2(17).ToString
+
+            ' A value of "SI" in column 19 preselects expense type "AD". Any other value,
+            ' including an empty one, selects the blank item.
+            If myReader2(19).ToString = "SI" Then
+                ComboBox4.SelectedItem = "AD"
+            Else
+                ComboBox4.SelectedItem = "  "
+            End If
+
+
+            myReader2.Close()
+
+        Else : canc2()
+        End If
+
+        ' Each lookup closes the connection on exit, even if the caller had it open already.
+        If objConnection.State = ConnectionState.Open Then
+            objConnection.Close()
+        End If
+        If Err.Number <> 0 Then
+            MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbNewLine & "Contattare il Fornitore del Software per segnalare l'errore.")
+            Dim sFile As String = Application.StartupPath & "\Error.log"
+            File.AppendAllText(sFile, Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbNewLine)
+        End If
+    End Sub
+    Private Sub attivasecondostep()
+        DateTimePicker1.Enabled = True
+
+    End Sub
+
+    Private Sub disattivasecondostep()
+        DateTimePicker1.Enabled = False
+
+    End Sub
+
+    Private Sub provabottone()
+        Dim n1 As Object = TextBox13.Text
+        Dim n2 As Object = TextBox14.Text
+
+        If TextBox13.Text = "" Then n1 = "0"
+        If TextBox14.Text = "" Then n2 = "0"
+
+        ' And binds tighter than Or, so the button is enabled in either of two cases. The first
+        ' needs a quantity above 0 and no larger than TextBox14, an enabled and non-empty
+        ' ComboBox1, and a non-blank barcode. The second needs a non-empty internal code, an
+        ' enabled ComboBox1, and a quantity no larger than TextBox14. It does not require a
+        ' quantity above 0.
+        If (Int(n1) > 0 And Int(n1) <= Int(n2) And ComboBox1.Enabled = True And ComboBox1.Text <> "") And (TextBox1.Text.TrimEnd(" ").Length <> 0) Or (TextBox2.Text <> "" And ComboBox1.Enabled = True And Int(n1) <= Int(n2)) Then
+            Button1.Enabled = True
+        Else : Button1.Enabled = False
+        End If
+        ' Hides the date warning every time the button state is worked out again.
+        Label16.Visible = False
+
+    End Sub
+    Private Sub TextBox13_TextChanged1(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        provabottone()
+
+        Dim n1 As Object = TextBox13.Text
+        Dim n2 As Object = TextBox14.Text
+
+        If TextBox13.Text = "" Then n1 = "0"
+        If TextBox14.Text = "" Then n2 = "0"
+
+        ' An empty box counts as 0. So when TextBox14 is empty, any quantity above 0 sets
+        ' VenditaOK to 0 without showing Label15.
+        If Int(n1) > Int(n2) Then
+            If TextBox14.Text <> "" Then Label15.Visible = True
+            VenditaOK = 0
+        Else
+            Label15.Visible = False
+            VenditaOK = 1
+        End If
+
+        ' With CheckBox2 checked, focus goes back to the barcode box after each change.
+        If CheckBox2.Checked = True Then TextBox1.Focus()
+    End Sub
+
+    Private Sub DateTimePicker1_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+        Try
+
+
+            If objConnection.State = ConnectionState.Closed Then objConnection.Open()
+
+            Dim datavendita As String
+            Dim oggi = Date.Today
+            datavendita = oggi.Month & "/" & oggi.Day & "/" & oggi.Year
+            ' Access date literals between # signs are read month first, so the date is built as
+            ' month/day/year.
+            datavendita = DateTimePicker1.Value.Month & "/" & DateTimePicker1.Value.Day & "/" & DateTimePicker1.Value.Year
+
+            ' Matches the product on either code box. Only the first ID returned is used.
+            Dim sql As String = "SELECT count(*) FROM Merce WHERE (CODBAR=? or CODINT=?)"
+            Dim cmd As New OleDb.OleDbCommand(sql, objConnection)
+            cmd.Parameters.AddWithValue("?", TextBox1.Text)
+            cmd.Parameters.AddWithValue("?", TextBox2.Text)
+            Dim myReader As OleDb.OleDbDataReader = cmd.ExecuteReader
+            myReader.Read()
+            Dim conta As Integer = myReader(0)
+            myReader.Close()
+
+            If conta > 0 Then
+
+                sql = "SELECT ID FROM Merce WHERE (CODBAR=? or CODINT=?)"
+                Dim cmd3 As New OleDb.OleDbCommand(sql, objConnection)
+                cmd3.Parameters.AddWithValue("?", TextBox1.Text)
+                cmd3.Parameters.AddWithValue("?", TextBox2.Text)
+                Dim myReader3 As OleDb.OleDbDataReader = cmd3.ExecuteReader
+                myReader3.Read()
+                Dim data7 As Object = myReader3(0)
+                myReader3.Close()
+
+                ' Outgoing movements are SCARICO and SPOSTAMENTO. The date is only changed when at
+                ' least one of them falls on or after the chosen date.
+                sql = "SELECT count(*) FROM Movimenti WHERE (Merce=" & data7 & ") and (Data>=#" & datavendita & "#) and (Tipologia='SCARICO' or Tipologia='SPOSTAMENTO')"
+                Dim cmd2 As New OleDb.OleDbCommand(sql, objConnection)
+                Dim myReader2 As OleDb.OleDbDataReader = cmd2.ExecuteReader
+                myReader2.Read()
+                Dim conta2 As Integer = myReader2(0)
+                myReader2.Close()
+
+                If conta2 > 0 Then
+
+                    sql = "SELECT count(*) FROM Movimenti WHERE (Merce=" & data7 & ") and (Data<#" & datavendita & "#) and (Tipologia='SCARICO' or Tipologia='SPOSTAMENTO')"
+                    Dim cmd5 As New OleDb.OleDbCommand(sql, objConnection)
+                    Dim myReader5 As OleDb.OleDbDataReader = cmd5.ExecuteReader()
+                    myReader5.Read()
+                    Dim mycount As Object = myReader5(0)
+                    myReader5.Close()
+
+                    If mycount > 0 Then
+
+                        ' Sorted newest first, so the first row is the latest outgoing movement
+                        ' before the chosen date. The picker moves back to it.
+                        sql = "SELECT Data FROM Movimenti WHERE (Merce=" & data7 & ") and Data<#" & datavendita & "# and (Tipologia='SCARICO' or Tipologia='SPOSTAMENTO') ORDER BY Data DESC"
+                        Dim cmd4 As New OleDb.OleDbCommand(sql, objConnection)
+                        Dim myReader4 As OleDb.OleDbDataReader = cmd4.ExecuteReader()
+                        myReader4.Read()
+                        Dim mydate = myReader4(0)
+                        myReader4.Close()
+
+                        DateTimePicker1.Value = mydate
+                        Label16.Text = "Ultima data valevole " & mydate
+                        Label16.Visible = True
+
+                    Else
+                        ' With no earlier outgoing movement, the picker falls back to today.
+                        DateTimePicker1.Value = Date.Today.Date
+                        Label16.Text = "Ultima data valevole " & Date.Today.Date
+                        Label16.Visible = True
+                    End If
+
+
+                Else : Label16.Visible = False
+
+                End If
+            End If
+
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
+
+            If CheckBox2.Checked = True Then TextBox1.Focus()
+
+            If Err.Number <> 0 Then
+                MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbNewLine & "Contattare il Fornitore del Software per segnalare l'errore.")
+                Dim sFile As String = Application.StartupPath & "\Error.log"
+                File.AppendAllText(sFile, Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbNewLine)
+            End If
+
+        Catch
+            ' Inside Catch the Err object holds the caught exception. It is shown and appended to
+            ' Error.log in the startup folder, stamped day/month/year and hour:minute.
+            If Err.Number <> 0 Then
+                MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbNewLine & "Contattare il Fornitore del Software per segnalare l'errore.")
+                Dim sFile As String = Application.StartupPath & "\Error.log"
+                File.AppendAllText(sFile, Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbNewLine)
+            End If
+        End Try
+    End Sub
+
+    Private Sub TextBox2_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+        ' Key code 13 is Enter. The lookup runs only on Enter with a non-empty internal code.
+        If Asc(e.KeyChar) = 13 And TextBox2.Text <> "" Then
+            riempicampidamerce2()
+            provabottone()
+            attivasecondostep()
+        End If
+        ' These lines run on every key press, not only on Enter, so ComboBox1 is reset to its
+        ' first item each time.
+        ComboBox1.SelectedIndex = 0
+        calcolagiacenza()
+        If CheckBox2.Checked = True Then TextBox1.Focus()
+
+    End Sub
+
+    Private Sub TextBox2_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+
+    End Sub
+
+    ''' <summary>
+    ''' Only the code box that matches the selected search mode is editable.
+    ''' </summary>
+    Private Sub RadioButton2_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        If RadioButton2.Checked = True Then
+            TextBox2.Enabled = True
+            TextBox1.Enabled = False
+            TextBox2.Focus()
+        End If
+    End Sub
+
+    Private Sub RadioButton1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        If RadioButton1.Checked = True Then
+            TextBox1.Enabled = True
+            TextBox2.Enabled = False
+            TextBox1.Focus()
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Same lookup as riempicampidamerce, but it does not fill TextBox17 and leaves the form
+    ''' unchanged when nothing matches.
+    ''' </summary>
+    Private Sub riempicampidamerce2()
+        If objConnection.State = ConnectionState.Closed Then objConnection.Open()
+        Dim strSQL As String
+        Dim conteggio As Integer
+        Dim condizione1 As String
+        Dim valore1 As String
+
+        If RadioButton1.Checked = True Then
+            condizione1 = "CODBAR=?"
+            valore1 = TextBox1.Text
+        Else : condizione1 = "CODINT=?"
+            valore1 = TextBox2.Text
+        End If
+
+        strSQL = "SELECT count(*) FROM Merce WHERE " & condizione1
+        Dim objCmd As New OleDb.OleDbCommand(strSQL, objConnection)
+        objCmd.Parameters.AddWithValue("?", valore1)
+        Dim myReader As OleDb.OleDbDataReader = objCmd.ExecuteReader()
+        myReader.Read()
+        conteggio = (myReader(0))
+        myReader.Close()
+
+        If conteggio > 0 Then
+            strSQL = "SELECT * FROM Merce WHERE " & condizione1
+            Dim objCmd2 As New OleDb.OleDbCommand(strSQL, objConnection)
+            objCmd2.Parameters.AddWithValue("?", valore1)
+            Dim myReader2 As OleDb.OleDbDataReader = objCmd2.ExecuteReader()
+            myReader2.Read()
+
+            TextBox3.Text = myReader2(3).ToString
+            TextBox4.Text = myReader2(4).ToString
+            TextBox5.Text = myReader2(5).ToString
+            TextBox6.Text = myReader2(6).ToString
+            TextBox7.Text = myReader2(7).ToString
+            TextBox8.Text = myReader2(8).ToString
+            TextBox9.Text = myReader2(9).ToString
+
+            strSQL = "SELECT IVACONSIGLIATA FROM Materiale WHERE Merce=" & myReader2(0)
+            Dim objCmd4 As New OleDb.OleDbCommand(strSQL, objConnection)
+            Dim myReader4 As OleDb.OleDbDataReader = objCmd4.ExecuteReader()
+            myReader4.Read()
+            TextBox19.Text = myReader4(0).ToString
+            myReader4.Close()
+
+            TextBox10.Text = myReader2(10).ToString
+            TextBox11.Text = myReader2(11).ToString
+            TextBox12.Text = myReader2(12).ToString
+
+            TextBox26.Text = myReader2(13).ToString & myReader2(14).ToString & myReader2(15).ToString & myReader2(16).ToString
+
+
+            TextBox15.Text = myReader2(17).ToString
+
+            If RadioButton2.Checked = True Then TextBox1.Text = myReader2(1).ToString Else : TextBox2.Text = myReader2(2).ToString
+
+            If myReader2(19).ToString = "SI" Then
+                ComboBox4.SelectedItem = "AD"
+            Else
+                ComboBox4.SelectedItem = "  "
+            End If
+
+            myReader2.Close()
+
+        End If
+
+        If objConnection.State = ConnectionState.Open Then
+            objConnection.Close()
+        End If
+        If Err.Number <> 0 Then
+            MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbNewLine & "Contattare il Fornitore del Software per segnalare l'errore.")
+            Dim sFile As String = Application.StartupPath & "\Error.log"
+            File.AppendAllText(sFile, Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbNewLine)
+        End If
+    End Sub
+
+    Private Sub ScaricoMerce_Shown(ByVal sender As Object, ByVal e As System.EventArgs)
+        riempicombomagazzini()
+        controllo2_0()
+        AssegnaDatiMerce()
+        caricaDIPENDENTI()
+        caricaClienti()
+
+        riempicombocodici()
+        ' Customer preselection only happens while the CondizioniVendita form is visible.
+        If CondizioniVendita.Visible = True Then RiempiDaCV()
+        ' This runs after the other fills, so the expense type always starts blank here.
+        RiempiTipoDiSpesa()
+    End Sub
+
+    Private Sub RiempiTipoDiSpesa()
+        ComboBox4.Items.Clear()
+        ComboBox4.Items.Add("  ")
+        ComboBox4.Items.Add("AA")
+        ComboBox4.Items.Add("TK")
+        ComboBox4.Items.Add("FC")
+        ComboBox4.Items.Add("FV")
+        ComboBox4.Items.Add("SV")
+        ComboBox4.Items.Add("SP")
+        ComboBox4.Items.Add("AD")
+        ComboBox4.Items.Add("AS")
+        ComboBox4.Items.Add("SR")
+        ComboBox4.Items.Add("CT")
+        ComboBox4.Items.Add("PI")
+        ComboBox4.Items.Add("IC")
+        ComboBox4.SelectedItem = "  "
+    End Sub
+
+    Private Sub RiempiDaCV()
+
+        ' The customer ID comes from the sale-conditions form.
+        Dim mycond As Object = CondizioniVendita.TextBox4.Text
+        ComboBox1.SelectedIndex = 0
+        TextBox1.Text = CondizioniVendita.TextBox19.Text
+
+        If objConnection.State = ConnectionState.Closed Then objConnection.Open()
+        Dim objCmd As OleDb.OleDbCommand
+        Dim myReader As OleDb.OleDbDataReader
+        Dim strSQL As Object = "SELECT Count(*) FROM Anagrafica"
+        objCmd = New OleDb.OleDbCommand(strSQL, objConnection)
+        myReader = objCmd.ExecuteReader()
+
+        myReader.Read()
+        Dim conteggio As Integer = myReader(0)
+        myReader.Close()
+
+        ' The row position becomes the ComboBox3 index. This relies on ComboBox3 listing the
+        ' Anagrafica rows in this same order.
+        strSQL = "SELECT ID,Nome,Cognome,Ragionesociale FROM Anagrafica ORDER BY RagioneSociale, Cognome, Nome"
+        Dim objCmd2 As New OleDb.OleDbCommand(strSQL, objConnection)
+        Dim myReader2 As OleDb.OleDbDataReader = objCmd2.ExecuteReader()
+
+        ' The earlier count limits the loop, so Read is not called past the last row. If no ID
+        ' matches, ComboBox3 keeps its current selection.
+        For i As Integer = 0 To conteggio - 1
+            myReader2.Read()
+            If mycond = myReader2(0) Then
+                ComboBox3.SelectedIndex = i
+                Exit For
+            End If
+        Next
+
+        myReader2.Close()
+
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
+    End Sub
+End Class

@@ -1,0 +1,4 @@
+Partial Class zFatturePA
+    Inherits System.Windows.Forms.Form
+
+End Class

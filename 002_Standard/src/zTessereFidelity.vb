@@ -1,0 +1,125 @@
+Partial Public Class zTessereFidelity
+    Inherits System.Windows.Forms.Form
+
+    Private objConnection, objConnectionbis As MySql.Data.MySqlClient.MySqlConnection
+    Friend WithEvents Label22 As System.Windows.Forms.Label
+    Friend WithEvents ComboBox5 As System.Windows.Forms.ComboBox
+    Friend WithEvents ComboBox4 As System.Windows.Forms.ComboBox
+    Friend WithEvents ComboBox3 As System.Windows.Forms.ComboBox
+    Friend WithEvents ComboBox2 As System.Windows.Forms.ComboBox
+    Friend WithEvents ComboBox1 As System.Windows.Forms.ComboBox
+
+    ''' <summary>
+    ''' Fills ComboBox4 with card codes and ComboBox5 with "Cognome Nome" for cards whose IDCliente
+    ''' still has a row in Anagrafica. Items are always added to both lists together, so the same
+    ''' index points to the same card in each.
+    ''' </summary>
+    Private Sub riempiTESSERE()
+        Dim objCommand As MySql.Data.MySqlClient.MySqlCommand
+        Dim objDataReader As MySql.Data.MySqlClient.MySqlDataReader
+        Dim righe As Integer
+        Dim i As Integer
+        Dim sql As String
+        Dim riga As Integer = 0
+        ComboBox4.Items.Clear()
+        ' The connection is opened only when it is closed, so an open one is reused. It is closed
+        ' again at the end.
+        If Not objConnection.State = ConnectionState.Closed Then
+        Else
+            objConnection.Open()
+        End If
+        sql = "SELECT count(*) FROM TessereFidelity"
+        objCommand = New MySql.Data.MySqlClient.MySqlCommand(sql, objConnection)
+        objDataReader = objCommand.ExecuteReader
+        objDataReader.Read()
+        righe = objDataReader(0)
+        objDataReader.Close()
+        If righe > 0 Then
+            sql = "SELECT Codice,IDCliente FROM TessereFidelity"
+            Dim objCommandbis As New MySql.Data.MySqlClient.MySqlCommand(sql, objConnection)
+            Dim objDataReadertris As MySql.Data.MySqlClient.MySqlDataReader = objCommandbis.ExecuteReader
+            ' The loop runs once for each card counted by the first query.
+            For i = 0 To righe - 1
+                objDataReadertris.Read()
+                ' The customer queries use objConnectionbis because objDataReadertris still holds
+                ' a reader open on objConnection. Connector/NET allows only one open reader per
+                ' connection.
+                If Not objConnectionbis.State = ConnectionState.Closed Then
+                Else
+                    objConnectionbis.Open()
+                End If
+                sql = "SELECT count(*) FROM Anagrafica WHERE ID=@id"
+                Dim objCommand1 As New MySql.Data.MySqlClient.MySqlCommand(sql, objConnectionbis)
+                objCommand1.Parameters.AddWithValue("@id", objDataReadertris(1))
+                Dim objDataReader1 As MySql.Data.MySqlClient.MySqlDataReader = objCommand1.ExecuteReader
+                objDataReader1.Read()
+                riga = objDataReader1(0)
+                objDataReader1.Close()
+                If Not objConnectionbis.State = ConnectionState.Open Then
+                Else
+                    objConnectionbis.Close()
+                End If
+                ' A card whose customer no longer exists is left out of both lists. This means the
+                ' name query below always has a row to read.
+                If riga > 0 Then
+                    ComboBox4.Items.Add(objDataReadertris(0).ToString())
+
+                    '-----------------------------------------------------------------------------------------
+                    If Not objConnectionbis.State = ConnectionState.Closed Then
+                    Else
+                        objConnectionbis.Open()
+                    End If
+                    sql = "SELECT Cognome,Nome FROM Anagrafica WHERE ID=@id"
+                    Dim objCommand0 As New MySql.Data.MySqlClient.MySqlCommand(sql, objConnectionbis)
+                    objCommand0.Parameters.AddWithValue("@id", objDataReadertris(1))
+                    Dim objDataReader0 As MySql.Data.MySqlClient.MySqlDataReader = objCommand0.ExecuteReader
+                    objDataReader0.Read()
+                    ComboBox5.Items.Add(objDataReader0(0).ToString() & " " & objDataReader0(1).ToString())
+                    objDataReader0.Close()
+                    If Not objConnectionbis.State = ConnectionState.Open Then
+                    Else
+                        objConnectionbis.Close()
+                    End If
+                    '-----------------------------------------------------------------------------------------
+                End If
+            Next i
+            objDataReadertris.Close()
+        Else
+            ComboBox4.Enabled = False
+            ComboBox5.Enabled = False
+        End If
+        '----------------------------------------------------------------------------------------------
+        Label22.Text = ComboBox5.Items.Count
+        If Not objConnection.State = ConnectionState.Open Then
+        Else
+            objConnection.Close()
+        End If
+    End Sub
+
+    Private Sub riempiRIFERIMENTO()
+        ComboBox1.Items.Clear()
+        ComboBox1.Items.Add("PRODOTTI")
+        ComboBox1.Items.Add("SERVIZI")
+        ComboBox1.Items.Add("BONUS")
+        ComboBox1.Items.Add("SPECIAL")
+        ' Preselects the first choice, as the other fixed lists also do.
+        ComboBox1.SelectedIndex = 0
+    End Sub
+
+    Private Sub riempiTIPOLOGIA()
+        ComboBox2.Items.Clear()
+        ComboBox2.Items.Add("GOLD")
+        ComboBox2.Items.Add("SILVER")
+        ComboBox2.Items.Add("IVORY")
+        ComboBox2.Items.Add("STAR")
+        ComboBox2.SelectedIndex = 0
+    End Sub
+
+    Private Sub riempiOPERAZIONI()
+        ComboBox3.Items.Clear()
+        ComboBox3.Items.Add("AUMENTA")
+        ComboBox3.Items.Add("SCALA")
+        ComboBox3.Items.Add("SCARICA")
+        ComboBox3.SelectedIndex = 0
+    End Sub
+End Class
