@@ -279,115 +279,13 @@ errore:
         stampapraivacy()
     End Sub
 
-    Private Sub AnagraficaClienti_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
-        TipoRicerca()
-        riempilista()
-        EvidenziaLinea()
-        ControlloModuloSMS()
-        Apertura = 1
-        If Principale.Novità("RegaliAnagrafica") = False Then
-            Timer1.Interval = 1
-            Timer1.Start()
-        End If
 
-    End Sub
 
-    Private Sub ControlloModuloSMS()
-        If Principale.TextBoxSMS.Text = "0" Then Button9.Enabled = False Else Button9.Enabled = True
-    End Sub
-    Private Sub TipoRicerca()
-        Dim tiporic As String = Principale.RicCliTip.Text
-        If tiporic = "1" Then
-            RadioButton1.Checked = True
-        ElseIf tiporic = "2" Then
-            RadioButton2.Checked = True
-        ElseIf tiporic = "3" Then
-            RadioButton3.Checked = True
-        ElseIf tiporic = "4" Then
-            RadioButton4.Checked = True
-        ElseIf tiporic = "10" Then
-            RadioButton10.Checked = True
-        End If
-    End Sub
-    Private Sub PrincCHK2()
-        If Principale.CheckBox2.Checked = True Then
-            Principale.CheckBox2.Checked = False
-        Else
-            Principale.CheckBox2.Checked = True
-        End If
-    End Sub
 
-    Private Sub RadioButton1_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles RadioButton1.MouseClick
-        PrincCHK2()
-    End Sub
 
-    Private Sub RadioButton2_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles RadioButton2.MouseClick
-        PrincCHK2()
-    End Sub
 
-    Private Sub RadioButton3_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles RadioButton3.MouseClick
-        PrincCHK2()
-    End Sub
 
-    Private Sub RadioButton4_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles RadioButton4.MouseClick
-        PrincCHK2()
-    End Sub
-    Private Sub RadioButton10_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles RadioButton10.MouseClick
-        PrincCHK2()
-    End Sub
 
-    Private Sub Button8_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button8.Click
-        Principale.Audio("Click")
-        paginaIstruzioni = 1
-        StampaIstruzioniMontatura()
 
-    End Sub
-
-    Private Sub StampaIstruzioniMontatura()
-        Dim comand As New OleDbCommand
-        PrintPreviewDialog1 = New PrintPreviewDialog
-        PrintPreviewDialog1.Document = PrintDocument2
-        If Principale.TextBox8.Text <> "" Then
-            PrintPreviewDialog1.Document.PrinterSettings.PrinterName = Principale.TextBox8.Text
-        End If
-        PrintPreviewDialog1.ShowDialog()
-    End Sub
-
-    Private Sub Button9_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button9.Click
-        Principale.Audio("Click")
-        Principale.TabSMS()
-        If DataGridView1.RowCount > 0 Then
-            If Principale.ControllaFileSMS() = True Then
-
-                'chiamata file sms
-                Dim lista As String = ""
-                Dim i As Integer
-                For i = 0 To DataGridView1.RowCount - 1
-                    lista = lista & DataGridView1(0, i).Value & "|"
-                Next
-                Dim AppName As String
-                AppName = Application.StartupPath & "/Sms_Pub.exe Singolo=" & lista
-                Dim pid, result As Object
-                pid = Shell(AppName, AppWinStyle.NormalFocus)
-                If objConnection.State = ConnectionState.Closed Then objConnection.Open()
-
-                Dim origine As String = Principale.TextBox6.Text
-                origine = origine.Replace("'", "''")
-                Dim op As String = "Aperto Modulo per invio SMS"
-                result = "INSERT INTO Operazioni (Data,Ora,Testo,Utente) VALUES ('" & Now.Date & "','" & Now.Hour _
-                         & ":" & Now.Minute & "','" & op & "','" & origine & "');"
-                Dim cmd As New OleDbCommand(result, objConnection)
-                Dim da As OleDbDataAdapter = cmd.ExecuteScalar()
-                If objConnection.State = ConnectionState.Open Then objConnection.Close()
-                'chiamata file sms
-
-            Else
-                Principale.TextBoxSMS.Text = "0"
-                ControlloModuloSMS()
-            End If
-        Else
-            MsgBox("L'elenco è vuoto!!!", MsgBoxStyle.Exclamation)
-        End If
-    End Sub
 
 End Class

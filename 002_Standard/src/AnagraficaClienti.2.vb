@@ -134,7 +134,7 @@ Partial Public Class AnagraficaClienti
 
 #End Region
 
-    Private Sub AnagraficaClienti_Shown(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub AnagraficaClienti_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
         TipoRicerca()
         ' Blank or spaces-only text falls back to the "*Mostra Tutti*" placeholder, which the
         ' search code treats as no filter.

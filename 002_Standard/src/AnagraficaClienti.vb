@@ -58,13 +58,13 @@ Partial Public Class AnagraficaClienti
     Friend WithEvents FolderBrowserDialog2 As System.Windows.Forms.FolderBrowserDialog
     Public WithEvents TCP00A As System.Net.WebClient
 
-    Private Sub AnagraficaClienti_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs)
+    Private Sub AnagraficaClienti_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
         If AperturaCliente = 0 Then
             Call Principale.Audio("Close")
         End If
     End Sub
 
-    Private Sub AnagraficaClienti_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub AnagraficaClienti_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Call Principale.Audio("Open")
         ' Button6, GroupBox1 and RadioButton5 to RadioButton9 are shown only when
         ' Principale.TextBox1 reads "Amministratore".

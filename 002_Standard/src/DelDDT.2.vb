@@ -25,7 +25,6 @@ Partial Public Class DelDDT
     Friend WithEvents TextBox8 As System.Windows.Forms.TextBox
     Friend WithEvents ComboBox7 As System.Windows.Forms.ComboBox
     Friend WithEvents TextBox6 As System.Windows.Forms.TextBox
-    Friend WithEvents DataGridView1 As System.Windows.Forms.DataGridView
 
     Private Sub riempidaticlienti()
         On Error GoTo errorelog

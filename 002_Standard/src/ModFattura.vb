@@ -54,7 +54,7 @@ Partial Public Class ModFattura
     Friend WithEvents ComboBox11 As System.Windows.Forms.ComboBox
 
 
-    Private Sub ModFattura_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs)
+    Private Sub ModFattura_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' The online invoices are released only when the online flag is nonzero and neither
         ' InsFattura nor DelFattura is visible; while either of those forms is shown, the release
         ' is skipped.

@@ -387,7 +387,6 @@ Partial Public Class Principale
         End Try
     End Sub
 
-    Private NumeroV As Integer
 
     Private Sub TabNumeroAssistenza()
 

@@ -39,18 +39,10 @@ Partial Public Class Principale
     Friend WithEvents ToolStripSeparator51 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents ToolStripMenuItem71 As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents GiornalieroToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Public WithEvents TCP00 As System.Net.WebClient
-    Public WithEvents TCP01 As System.Net.WebClient
-    Public WithEvents TCP02 As System.Net.WebClient
-    Public WithEvents SMS001 As System.Net.WebClient
-    Public WithEvents SMS002 As System.Net.WebClient
-    Public WithEvents SMS003 As System.Net.WebClient
-    Public WithEvents TCP00A As System.Net.WebClient
-    Public WithEvents TCP00R As System.Net.WebClient
     Public WithEvents TCP00F As System.Net.WebClient
     Public WithEvents TCP00B As System.Net.WebClient
 
-    Private Sub Principale_Enter(sender As Object, e As EventArgs)
+    Private Sub Principale_Enter(sender As Object, e As EventArgs) Handles Me.Enter
 
         '*********************************************************************************************
         '*                                                                                           *
@@ -65,7 +57,7 @@ Partial Public Class Principale
 
     End Sub
 
-    Private Sub Principale_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs)
+    Private Sub Principale_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
 
         '*********************************************************************************************
         '*                                                                                           *
@@ -216,7 +208,7 @@ Partial Public Class Principale
 
     End Sub
 
-    Private Sub Principale_Load(sender As Object, e As EventArgs)
+    Private Sub Principale_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
         '*********************************************************************************************
         '*                                                                                           *

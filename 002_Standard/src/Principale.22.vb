@@ -10,12 +10,6 @@ Partial Public Class Principale
     Inherits System.Windows.Forms.Form
 
     Private ProcederePCIFCS As Integer
-    Dim numtel As String
-    Dim numtelTEC As String
-    Private NoCod As Integer
-    Private GiorniDemo As Integer
-    Private ProgrammaDEMO As String
-    Private ChiusuraForzata As Integer
     <DllImport("kernel32.dll", EntryPoint:="GetVolumeInformation")> Friend Shared Function GetVolumeInformation( _
           ByVal lpRootPathName As String, ByVal lpVolumeNameBuffer As String, ByVal nVolumeNameSize As Integer, _
           ByRef lpVolumeSerialNumber As Integer, ByRef lpMaximumComponentLength As Integer, _

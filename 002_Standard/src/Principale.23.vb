@@ -3,8 +3,6 @@ Imports System.Data.OleDb
 Partial Public Class Principale
     Inherits System.Windows.Forms.Form
 
-    Dim NDEMO As String ' Variabile che si trova nella tabella DatiSoftware Licenza
-    Dim Rinnovo As Boolean ' Variabile che riguarda scadenza programma
     Dim codice1A, codice1B, codice1C, codice1D, codice1E, codice1F, codice1G, codice1H, codice1I, codice1L, codice1M As String ' Variabili di conversione del codice di Rinnovo
 
     Private Sub controllaSECliente()

@@ -7,43 +7,10 @@ Imports System.IO.Directory
 Partial Public Class Principale
     Inherits System.Windows.Forms.Form
 
-    Friend WithEvents ClientiToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents DatiInterniToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ToolStripMenuItem46 As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ToolStripMenuItem47 As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ToolStripMenuItem48 As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ToolStripMenuItem49 As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ToolStripMenuItem50 As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ElencoUtentiToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ToolStripMenuItem51 As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ToolStripMenuItem52 As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ToolStripMenuItem53 As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ToolStripMenuItem54 As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ToolStripMenuItem57 As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents FatturazioneToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents OrdinazioniToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ToolStripMenuItem5 As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents MagazzinoToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents MerceToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents TextBox1 As System.Windows.Forms.TextBox
-    Friend WithEvents TextBox5 As System.Windows.Forms.TextBox
-    Friend WithEvents TextBox6 As System.Windows.Forms.TextBox
-    Friend WithEvents ScadenzarioToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents TextBoxiPassword As System.Windows.Forms.TextBox
-    Friend WithEvents TextBoxiUser As System.Windows.Forms.TextBox
-    Friend WithEvents TextBoxiDatabase As System.Windows.Forms.TextBox
-    Friend WithEvents TextBoxiIndirizzo As System.Windows.Forms.TextBox
-    Friend WithEvents TextBoxiSystem As System.Windows.Forms.TextBox
-    Friend WithEvents ToolStripStatusLabel1 As System.Windows.Forms.ToolStripStatusLabel
-    Friend WithEvents TextBoxPass1Ac As System.Windows.Forms.TextBox
-    Friend WithEvents TextBoxRinnovo As System.Windows.Forms.TextBox
 
-    Dim objConnection As OleDbConnection
-    Dim PRIMO As Integer
     ''' <summary>
     ''' These two variables are declared without a type, so they are Object.
     ''' </summary>
-    Dim Primoaccesso, ReFunControlli
     Dim Rinnovo As Boolean
 #Region "Controlli Utenti"
     Private Sub ControlloUtenti()

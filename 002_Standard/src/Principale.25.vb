@@ -11,11 +11,9 @@ Partial Public Class Principale
     ''' <summary>
     ''' Both fields are untyped and hold Object values.
     ''' </summary>
-    Dim IMPORT1
     ''' <summary>
     ''' Set to 1 after an automatic backup has run.
     ''' </summary>
-    Public OneSave As Integer
     ''' <summary>
     ''' Makes at most one backup per month or per day, depending on TextAutoSaveDB. A remote server
     ''' (TextBoxiSystem "1") gets a mysqldump export plus a copy of the local file. Otherwise only

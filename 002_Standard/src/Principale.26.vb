@@ -12,14 +12,9 @@ Imports System.ComponentModel
 Partial Public Class Principale
     Inherits System.Windows.Forms.Form
 
-    Private numcell As String
-    Private InternetCheck As Integer
-    Private UscitaRapida As Integer
-    Public PercorsoDati As String
     Private ApriRicercaOnline As Integer
     Public AvvioSoftware As Integer
     Public SaltaOnLine As Integer
-    Private StoAggiornando As Integer
 
     Friend WithEvents TextBoxStep16 As System.Windows.Forms.TextBox
     Friend WithEvents TextBoxStep15 As System.Windows.Forms.TextBox
@@ -336,7 +331,7 @@ Partial Public Class Principale
     ''' Runs the startup steps in a fixed order. After each step its TextBoxStepNN box is set to
     ''' "1", so the boxes show how far startup got before an error sent control to quiErrore.
     ''' </summary>
-    Private Sub Principale_Shown(sender As Object, e As EventArgs)
+    Private Sub Principale_Shown(sender As Object, e As EventArgs) Handles Me.Shown
         Me.AutoScaleMode = AutoScaleMode.Dpi
 
 

@@ -17,8 +17,6 @@ Imports MySql.Data.MySqlClient
 Partial Public Class Principale
     Inherits System.Windows.Forms.Form
 
-    Dim NomeProdotto As String
-    Dim LinkPubblicità As String
     Dim DBHost_ATT As String
     Dim DBNome_ATT As String
     Dim DBUser_ATT As String

@@ -13,7 +13,6 @@ Imports System.ComponentModel
 Partial Public Class Principale
     Inherits System.Windows.Forms.Form
 
-    Dim NumeroVagg As Integer
 
 #Region " Funzione Aggiornamento DB locale con i dati presenti sul DB Online "
     Private Sub iLoadPointFidelity() 'Carica i valori impostati per i punti fidelty

@@ -18,10 +18,6 @@ Imports System.IO.Compression
 Partial Public Class Principale
     Inherits System.Windows.Forms.Form
 
-    Dim controlloMySqlN As Integer
-    Dim NumeroAssistenza As Integer
-    Dim objConnection As OleDb.OleDbConnection
-    Dim Merce As Integer
     Dim StatoInternet As Integer
     Dim Connessione As Boolean
 

@@ -13,7 +13,6 @@ Partial Public Class Principale
     ''' A value of 0 means no terminal holds the invoice lock; otherwise it is the holding
     ''' terminal's number, compared with TextBoxNegozioFatture.
     ''' </summary>
-    Dim BloccoFatture As Integer
 
     Private Sub ToolStripMenuItem3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem3.Click
         Call Audio("Click")

@@ -13,7 +13,6 @@ Partial Public Class Principale
 
 
 #Region "Dich"
-    Dim ReFunControlli As Object
 
 #End Region
 

@@ -65,15 +65,6 @@ Partial Public Class Principale
     ''' at or above &amp;H80000000 reads as negative. Hex() still gives the same 8 hex digits, for
     ''' example -1 shows as "FFFFFFFF". On a False return the ByRef outputs are not meaningful.
     ''' </summary>
-    Friend Declare Function GetVolumeInformation Lib "kernel32.dll" Alias _
-"GetVolumeInformation" (ByVal lpRootPathName As String, _
-ByVal lpVolumeNameBuffer As String, _
-ByVal nVolumeNameSize As Integer, _
-ByRef lpVolumeSerialNumber As Integer, _
-ByRef lpMaximumComponentLength As Integer, _
-ByRef lpFileSystemFlags As Integer, _
-ByVal lpFileSystemNameBuffer As String, _
-ByVal nFileSystemNameSize As Integer) As Boolean
 
     ''' <summary>
     ''' A True result only means Windows sees some configured connection. It does not prove that any

@@ -603,38 +603,8 @@ Partial Public Class Principale
         StatoInternet = Descrizione
     End Sub
 
-    Private Sub ControlloMySql()
-        If System.IO.File.Exists(System.Windows.Forms.Application.StartupPath & "\MySql.Data.dll") Then
-        Else
-            ConnessioneInternet()
 
-            If Connessione = True And (StatoInternet = 81 Or StatoInternet = 18 Or StatoInternet = 82 Or StatoInternet = 86) Then
-                If BackgroundWorker3.IsBusy <> True Then
-                    ' Start the asynchronous operation.
-                    BackgroundWorker3.RunWorkerAsync()
-                End If
-            Else
-                If controlloMySqlN = 0 Then
-                    MsgBox("ATTENZIONE!!!" & Chr(13) & "Impossibile trovare il file MySql.Data.dll" & Chr(13) & "Il menu merce sarà inattivo." & Chr(13) & Chr(13) & "Per risolvere il problema collegare i pc ad internet e riavviare il software." & Chr(13) & "oppure contattare il fornitore al numero 0123/456789", MsgBoxStyle.Critical)
-                    MerceToolStripMenuItem.Enabled = False
-                    controlloMySqlN = 1
-                End If
-            End If
-        End If
 
-    End Sub
-
-    Private Sub download1()
-        Dim Iaddress As String = "http://downloads.example/public/Software/MySql.Data.dll"
-        TCP00.DownloadFile(Iaddress, System.Windows.Forms.Application.StartupPath & "\MySql.Data.dll")
-    End Sub
-
-    Private Sub download2()
-        Dim Iaddress As String = "http://downloads.example/public/Software/LorviTia.exe"
-        TCP00.DownloadFile(Iaddress, System.Windows.Forms.Application.StartupPath & "\LorviTia.exe")
-
-        System.IO.File.Create(System.Windows.Forms.Application.StartupPath & "\LorviTia4.txt")
-    End Sub
 
 #End Region
 

@@ -8,7 +8,6 @@ Imports System.Net
 Partial Public Class SincronizzaAOL
     Inherits System.Windows.Forms.Form
 
-    Private Declare Function InternetGetConnectedState Lib "wininet.dll" (ByRef Description As Integer, ByVal ReservedValue As Integer) As Boolean
 
     Private Sub SincronizzaROL_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 

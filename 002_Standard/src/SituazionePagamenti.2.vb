@@ -1,17 +1,10 @@
 Imports System.Data.OleDb
 Imports System.Drawing.Printing
 
-Public Class SituazionePagamenti
-    Private objConnection As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Principale.TextBox5.Text & ";Persist Security Info=False")
+Partial Public Class SituazionePagamenti
     Private ID As Integer
     Private Cliente As String
 
-    Private Sub SituazionePagamenti_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        ID = Int(SchedaCliente.TextBox35.Text)
-        Cliente = (SchedaCliente.TextBox1.Text & " " & SchedaCliente.TextBox2.Text).Replace("'", "''")
-
-        caricalista()
-    End Sub
 
     Private Sub caricalista()
         If objConnection.State = ConnectionState.Closed Then objConnection.Open()
@@ -75,34 +68,7 @@ Public Class SituazionePagamenti
         End If
         If objConnection.State = ConnectionState.Open Then objConnection.Close()
     End Sub
-    Private Sub ComboBox1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
-        e.Handled = True
-    End Sub
-    Private Sub ComboBox1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
-    End Sub
 
-    Private Sub DataGridView4_CellContentClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView4.CellContentClick
 
-    End Sub
-
-    Private Sub DataGridView4_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles DataGridView4.MouseClick
-        On Error GoTo ErrorHandle
-        ' The left button is required, and the details come from the current row, not from the
-        ' clicked point.
-        If e.Button = Windows.Forms.MouseButtons.Left And DataGridView4.Rows.Count > 0 Then
-            TextBox1.Text = DataGridView4.Rows((DataGridView4.CurrentRow.Index)).Cells(1).Value.ToString()
-            TextBox2.Text = DataGridView4.Rows((DataGridView4.CurrentRow.Index)).Cells(2).Value
-            TextBox3.Text = DataGridView4.Rows((DataGridView4.CurrentRow.Index)).Cells(3).Value
-            TextBox9.Text = DataGridView4.Rows((DataGridView4.CurrentRow.Index)).Cells(4).Value.ToString()
-        End If
-        Exit Sub
-' Any error in the handler shows a message and appends one line to Error.log in the program
-' folder.
-ErrorHandle:
-        MsgBox("Unexpected error" + Err.Number.ToString + " in Form " & Me.Name.ToString + vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
-        System.IO.File.AppendAllText(Application.StartupPath & "\Error.log", Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
-    End Sub
-    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
-    End Sub
 
 End Class

@@ -124,7 +124,7 @@ Public Class SituazionePagamenti
         End If
     End Sub
 
-    Private Sub DataGridView4_MouseClick(sender As Object, e As MouseEventArgs)
+    Private Sub DataGridView4_MouseClick(sender As Object, e As MouseEventArgs) Handles DataGridView4.MouseClick
         On Error GoTo errore2
         If e.Button = MouseButtons.Left And DataGridView4.Rows.Count > 0 Then
             ComboBox1.SelectedItem = (DataGridView4.Rows(DataGridView4.CurrentRow.Index).Cells(1).Value.ToString)

@@ -226,11 +226,6 @@ here:
 
     End Sub
 
-    Private Function TabellaShop(ByVal nome As String) As String
-        ' Backticks inside the prefix are doubled so they cannot close the quoted identifier.
-        ' Prefix "x_" gives `x_hikashop_product`.
-        Return "`" & (TextBoxIkaShopTab.Text & nome).Replace("`", "``") & "`"
-    End Function
 
     Private Sub ResetCampiModifica()
 

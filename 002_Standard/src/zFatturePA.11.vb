@@ -48,11 +48,7 @@ Partial Public Class zFatturePA
     ''' calls. It is reset only after the last page is drawn.
     ''' </summary>
     Dim NumeroRighe As Integer
-    Dim NumPagParziale As Integer
-    Dim STARTC As Integer
-    Dim ENDC As Integer
     Dim NumPagine As Integer
-    Dim RIGHEfatte As Integer
 
     Private Sub Button71_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button71.Click
 

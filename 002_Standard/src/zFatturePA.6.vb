@@ -160,7 +160,7 @@ Partial Public Class zFatturePA
         MsgBox("Dati Inseriti.", MsgBoxStyle.Information)
         Exit Sub
     End Sub
-    Private Sub DataGridView12_CellMouseDown(sender As Object, e As DataGridViewCellMouseEventArgs)
+    Private Sub DataGridView12_CellMouseDown(sender As Object, e As DataGridViewCellMouseEventArgs) Handles DataGridView12.CellMouseDown
         If e.Button = Windows.Forms.MouseButtons.Right Then
             ' The row removed is CurrentRow, which right-click does not move. It can differ from
             ' the row under the pointer.
@@ -227,14 +227,14 @@ Partial Public Class zFatturePA
         TextBox185.Text = ""
         Exit Sub
     End Sub
-    Private Sub DataGridView19_CellMouseDown(sender As Object, e As DataGridViewCellMouseEventArgs)
+    Private Sub DataGridView19_CellMouseDown(sender As Object, e As DataGridViewCellMouseEventArgs) Handles DataGridView19.CellMouseDown
         If e.Button = Windows.Forms.MouseButtons.Right Then
             If MsgBox("ATTENZIONE!!!" + vbCrLf + "Eliminare Dati Veicoli ID_Riga " & Me.DataGridView19.Item(0, Me.DataGridView19.CurrentRow.Index).Value & "?", MsgBoxStyle.YesNo) = vbYes Then
                 DataGridView19.Rows.RemoveAt(Me.DataGridView19.CurrentRow.Index)
             End If
         End If
     End Sub
-    Private Sub DataGridView13_CellMouseDown(sender As Object, e As DataGridViewCellMouseEventArgs)
+    Private Sub DataGridView13_CellMouseDown(sender As Object, e As DataGridViewCellMouseEventArgs) Handles DataGridView13.CellMouseDown
         If e.Button = Windows.Forms.MouseButtons.Right Then
             ' Removing a DDT does not remove carrier rows that already refer to its number. Only
             ' the DDT list is refreshed.

@@ -571,20 +571,6 @@ Partial Public Class zFatturePA
         TextBox99.Text = ""
     End Sub
 
-    Private Sub Button4_Click(sender As Object, e As EventArgs) Handles Button4.Click
-
-
-        ' Nothing is added while ComboBox60 is empty.
-        If ComboBox60.Text <> "" Then
-            AggiungiDatiConvenzione()
-            ResetDatiConvenzione()
-
-        Else
-
-            MsgBox("Nessuna Linea Selezionata!", MsgBoxStyle.Exclamation)
-        End If
-
-    End Sub
 
 
 End Class

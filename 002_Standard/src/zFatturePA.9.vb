@@ -8,7 +8,6 @@ Imports MySql.Data.MySqlClient
 Partial Public Class zFatturePA
     Inherits System.Windows.Forms.Form
 
-    Dim objConnection As MySqlConnection
 
     ''' <summary>
     ''' DataGridView1 lists the invoices to issue. Rows in DataGridView2 (item lines), DataGridView6

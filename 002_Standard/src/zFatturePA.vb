@@ -29,7 +29,6 @@ Partial Public Class zFatturePA
     Friend WithEvents PrintDocument2 As System.Drawing.Printing.PrintDocument
     Friend WithEvents Button75 As System.Windows.Forms.Button
 
-    Public WithEvents TCP00 As System.Net.WebClient
 
 
     Function NumeroClienti()
@@ -55,7 +54,7 @@ Partial Public Class zFatturePA
         Maius = TastoAscii
     End Function
 
-    Private Sub zFatturePA_Load(sender As Object, e As EventArgs)
+    Private Sub zFatturePA_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         If Not File.Exists(Application.StartupPath & "\FTPADB.mdb") Then
             Try
                 Dim urlAddress As String = "http://downloads.example/public/Software/FTPADB.mdb.zip"
@@ -68,7 +67,7 @@ Partial Public Class zFatturePA
 
     End Sub
 
-    Private Sub FatturePA_Shown(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub FatturePA_Shown(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Shown
         RiempiGrigliaDocumenti()
         RiempiComboIDPaese()
         ComboBox4.Items.Add("SU")

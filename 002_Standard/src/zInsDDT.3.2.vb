@@ -7,48 +7,7 @@ Partial Public Class zInsDDT
     Friend WithEvents Button2 As System.Windows.Forms.Button
 
 
-    Private Sub Button3_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        ModFornitore.Show()
-    End Sub
 
-    Private Sub Button9_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-
-        ' Empty or non-numeric text throws here, and this handler has no error trap.
-        Dim prezzo As Double = TextBox14.Text
-        Dim iva As Double
-
-        iva = TextBox10.Text
-        Dim scrupoloso As Double
-        scrupoloso = TextBox12.Text
-
-        Dim Xstrima As Double
-        Dim Xscrupoloso As Double
-        Dim strima As Double
-        ' Example: 10 × 20 / 100 × 3 = 6. The result overwrites TextBox14, which was one of the
-        ' inputs.
-        strima = Math.Round((scrupoloso * iva / 100 * prezzo), 2, MidpointRounding.AwayFromZero)
-        TextBox14.Text = strima
-
-        Select Case ComboBox3.Text
-            Case Is = "Esente" : Dim ZIva As Integer = 0
-            Case Is = "4" : Dim ZIva As Integer = 4
-            Case Is = "10" : Dim ZIva As Integer = 10
-            Case Is = "20" : Dim ZIva As Integer = 20
-        End Select
-
-        Xstrima = TextBox14.Text * 1
-        Xscrupoloso = TextBox12.Text * 1 * TextBox10.Text
-
-        If Xstrima <= Xscrupoloso Or Xstrima = Xscrupoloso Then
-            Button5.Enabled = True
-        Else
-            Button5.Enabled = False
-        End If
-        ' Because TextBox14 is both input and output, a second click would apply the percentage to
-        ' the previous result.
-        Button9.Enabled = False
-
-    End Sub
 
     Private Sub richiedistampa()
         Dim risposta As DialogResult
