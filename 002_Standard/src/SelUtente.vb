@@ -1,0 +1,232 @@
+Imports System.IO
+Imports System.Data.OleDb
+
+Public Class SelUtente
+    Dim RUOLO As String
+    Dim objConnection As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Principale.TextBox5.Text & ";Persist Security Info=False")
+    Private Sub OK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK.Click
+        Dim cmd As New OleDbCommand
+        If objConnection.State = ConnectionState.Closed Then
+            objConnection.Open()
+        End If
+        cmd.Connection = objConnection
+        On Error GoTo Errore
+        If UsernameTextBox.Text = "" And PasswordTextBox.Text <> "" Then
+            MsgBox("Bisogna inserire un nome Utente")
+            objConnection.Close()
+            Exit Sub
+        ElseIf UsernameTextBox.Text <> "" And PasswordTextBox.Text = "" Then
+            MsgBox("Bisogna inserire la Password")
+            objConnection.Close()
+            Exit Sub
+        ElseIf UsernameTextBox.Text = "" And PasswordTextBox.Text = "" Then
+            MsgBox("Bisogna inserire i dati per l'Accesso Utente")
+            objConnection.Close()
+            Exit Sub
+        End If
+        Dim pippo As String = ""
+        For iM As Integer = 0 To PasswordTextBox.Text.Length - 1
+            pippo = pippo & Codifica(Asc(PasswordTextBox.Text.Substring(iM, 1)).ToString)
+        Next
+        Dim Sql As String = "SELECT count(*) FROM Utente WHERE Nome=? AND [Password]=? AND Attivo='SI'"
+        Dim oCmd As New OleDbCommand(Sql, objConnection)
+        oCmd.Parameters.AddWithValue("@Nome", UsernameTextBox.Text)
+        oCmd.Parameters.AddWithValue("@Password", pippo)
+        Dim lettore1 As OleDbDataReader = oCmd.ExecuteReader
+        lettore1.Read()
+        Dim rec As Integer = lettore1.Item(0)
+        lettore1.Close()
+        If rec = 0 Then
+            Dim adesso As DateTime = DateTime.Now
+            If Not File.Exists(Application.StartupPath & "\Ottica.log") Then
+                Dim sw As StreamWriter = File.CreateText(Application.StartupPath & "\Ottica.log")
+                File.SetAttributes(Application.StartupPath & "\Ottica.log", FileAttributes.Hidden)
+                sw.WriteLine(adesso & " Utente inserito : " & UsernameTextBox.Text)
+                sw.Flush()
+                sw.Close()
+            Else
+                Dim sw As StreamWriter = File.AppendText(Application.StartupPath & "\Ottica.log")
+                sw.WriteLine(adesso & " Utente inserito : " & UsernameTextBox.Text)
+                sw.Flush()
+                sw.Close()
+            End If
+            MsgBox("Utente Disattivato o" & vbCr & "Dati Incorretti!" & vbCr & "Accesso Negato.")
+            UsernameTextBox.Text = ""
+            PasswordTextBox.Text = ""
+            Principale.TextBox1.Text = ""
+        Else        'QUA
+            Sql = "SELECT * FROM Utente WHERE Nome=? AND [Password]=?"
+            Dim oCmd1 As New OleDbCommand(Sql, objConnection)
+            oCmd1.Parameters.AddWithValue("@Nome", UsernameTextBox.Text)
+            oCmd1.Parameters.AddWithValue("@Password", pippo)
+            Dim lettore As OleDbDataReader = oCmd1.ExecuteReader
+            Dim NomeCompleto As String
+            lettore.Read()
+            Dim ID As Integer = lettore.Item(0)
+            NomeCompleto = lettore.Item(1)
+            RUOLO = lettore.Item(4)
+            Principale.TextBox1.Text = RUOLO
+            lettore.Close()
+            MsgBox("Benvenuto " & NomeCompleto)
+            Principale.TextBox6.Text = NomeCompleto
+            If objConnection.State = ConnectionState.Open Then
+                objConnection.Close()
+            End If
+            If objConnection.State = ConnectionState.Closed Then
+                objConnection.Open()
+            End If
+            Dim Op As String = Principale.TextBox6.Text
+            Sql = "INSERT INTO Operazioni (Data,Ora,Testo,Utente) VALUES (?,?,?,?);"
+            Dim cmdx As New OleDbCommand(Sql, objConnection)
+            cmdx.Parameters.AddWithValue("@Data", CStr(Now.Date))
+            cmdx.Parameters.AddWithValue("@Ora", Now.Hour & ":" & Now.Minute)
+            cmdx.Parameters.AddWithValue("@Testo", "L'Utente con username: " & UsernameTextBox.Text & " ha effettuato l'accesso")
+            cmdx.Parameters.AddWithValue("@Utente", Op)
+            Dim x = cmdx.ExecuteScalar()
+            If objConnection.State = ConnectionState.Open Then
+                objConnection.Close()
+            End If
+            Principale.ClientiToolStripMenuItem.Enabled = True
+            Principale.MerceToolStripMenuItem.Enabled = True
+            Principale.MagazzinoToolStripMenuItem.Enabled = True
+            Principale.OrdinazioniToolStripMenuItem.Enabled = True      'Ordini db e file
+            Principale.ToolStripMenuItem5.Enabled = True        'Fat File
+            Principale.FatturazioneToolStripMenuItem1.Enabled = True        'Fatt Db
+            Principale.DatiInterniToolStripMenuItem.Enabled = True      'M/M/G
+            Principale.ToolStripMenuItem54.Enabled = True       'Fatture da evadere
+            Principale.ScadenzarioToolStripMenuItem1.Enabled = True     'Fatturato
+            Principale.ToolStripMenuItem46.Enabled = True       'Tabelle
+            Principale.ToolStripMenuItem48.Enabled = True       'Statistiche
+            Principale.ToolStripMenuItem49.Enabled = True       'Report
+            Principale.ToolStripMenuItem50.Enabled = True       'Statistiche
+            Principale.ToolStripMenuItem51.Enabled = True
+            Principale.ToolStripMenuItem52.Enabled = True
+            Principale.ToolStripMenuItem53.Enabled = True
+            Principale.ToolStripMenuItem57.Enabled = True       'Invio Email
+            Principale.ElencoUtentiToolStripMenuItem.Enabled = True        'Utenti
+            Principale.ToolStripMenuItem47.Enabled = False      'Report
+            If RUOLO = "Amministratore" Then
+                Principale.ClientiToolStripMenuItem.Enabled = True
+                Principale.MerceToolStripMenuItem.Enabled = True
+                Principale.MagazzinoToolStripMenuItem.Enabled = True
+                Principale.OrdinazioniToolStripMenuItem.Enabled = True      'Ordini db e file
+                Principale.ToolStripMenuItem5.Enabled = True        'Fat File
+                Principale.FatturazioneToolStripMenuItem1.Enabled = True        'Fatt Db
+                Principale.DatiInterniToolStripMenuItem.Enabled = True      'M/M/G
+                Principale.ToolStripMenuItem54.Enabled = True       'Fatture da evadere
+                Principale.ScadenzarioToolStripMenuItem1.Enabled = True     'Fatturato
+                Principale.ToolStripMenuItem46.Enabled = True       'Tabelle
+                Principale.ToolStripMenuItem48.Enabled = True       'Statistiche
+                Principale.ToolStripMenuItem49.Enabled = True       'Report
+                Principale.ToolStripMenuItem50.Enabled = True       'Statistiche
+                Principale.ToolStripMenuItem51.Enabled = True
+                Principale.ToolStripMenuItem52.Enabled = True
+                Principale.ToolStripMenuItem53.Enabled = True
+                Principale.ToolStripMenuItem57.Enabled = True       'Invio Email
+                Principale.ElencoUtentiToolStripMenuItem.Enabled = True        'Utenti
+                Principale.ToolStripMenuItem47.Enabled = False      'Report
+            Else
+                Principale.ToolStripMenuItem46.Enabled = True       'Tabelle
+                Principale.ToolStripMenuItem47.Enabled = False      'Report
+                Principale.ToolStripMenuItem48.Enabled = True       'Statistiche
+                Principale.ToolStripMenuItem49.Enabled = False      'Report
+                Principale.ToolStripMenuItem50.Enabled = True       'Statistiche
+                Principale.ToolStripMenuItem51.Enabled = False      'Form Carichi 
+                Principale.ToolStripMenuItem52.Enabled = False      'Elenco Carichi
+                Principale.ToolStripMenuItem53.Enabled = False      'Condizioni
+                Principale.ToolStripMenuItem57.Enabled = False      'Invio Email
+                Principale.ElencoUtentiToolStripMenuItem.Enabled = False        'Utenti
+            End If
+            If Principale.TextBox1.Text = "Amministratore" Then
+                Principale.ServerClientToolStripMenuItem.Visible = True
+                Principale.ToolStripSeparator11.Visible = True
+            Else
+                Principale.ServerClientToolStripMenuItem.Visible = False
+                Principale.ToolStripSeparator11.Visible = False
+            End If
+            If Principale.ClientiToolStripMenuItem.Enabled = True Then
+                If Principale.TextCompleanni.Text = "0" Then
+                    compleanni()
+                    Principale.TextCompleanni.Text = "1"
+                End If
+            End If
+            If Principale.CheckBox1.Checked = True Then
+                Principale.CheckBox1.Checked = False
+            Else
+                Principale.CheckBox1.Checked = True
+            End If
+            Me.Close()
+        End If
+Errore:
+        If Err.Number Then
+            MsgBox("Unexpected error" + Err.Number.ToString + " in Form " + Me.Name.ToString + vbCrLf + "Contattare il Fornitore del Software per segnalare l'errore.")
+            Dim sLogFile As String = System.Windows.Forms.Application.StartupPath & "\Error.log"
+            File.AppendAllText(sLogFile, System.DateTime.Now.Day.ToString() & "/" & System.DateTime.Now.Month.ToString() & "/" & System.DateTime.Now.Year.ToString() & " Ora:" & System.DateTime.Now.Hour & ":" & _
+                                   System.DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString + " - Descrizione Tecnica: " & Err.Description & vbNewLine)
+        End If
+    End Sub
+    Function Codifica(ByVal carattere)
+        Dim Codice As String = "" : Dim j As Integer = 0
+        j = 4
+        If carattere + j > 255 Then carattere = carattere - 255
+        Codice = Chr(carattere + j).ToString
+        Return Codice
+    End Function
+    Private Sub Cancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Cancel.Click
+        Me.Close()
+    End Sub
+    Private Sub SelUtente_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    End Sub
+
+
+    Private Sub compleanni()
+        Dim CMD As OleDbCommand
+        Dim Compiler As Date = DateTime.Now.Date
+        Dim DataCompleanni, Data As Date
+        Dim sWhere As String
+        Dim lettore As OleDbDataReader
+        Dim Giorno, Mese, NumRec As Integer
+        Dim Messaggio As String = "Compleanni di oggi " + DateTime.Now.ToString.Substring(0, 10) + " :" & vbCr & vbCr
+        If objConnection.State = ConnectionState.Closed Then
+            objConnection.Open()
+        End If
+        sWhere = "SELECT Count(*) FROM Anagrafica"
+        CMD = New OleDbCommand(sWhere, objConnection)
+        lettore = CMD.ExecuteReader
+        lettore.Read()
+        NumRec = lettore.Item(0)
+        lettore.Close()
+        If NumRec > 0 Then
+            sWhere = "SELECT * FROM Anagrafica ORDER BY Cognome"
+            Dim oCmd As New OleDbCommand(sWhere, objConnection)
+            Dim lettore2 As OleDbDataReader = oCmd.ExecuteReader
+            For Item As Integer = 0 To NumRec - 1
+                lettore2.Read()
+                DataCompleanni = lettore2.Item(5)
+                Dim Y1 As String = DataCompleanni.Month.ToString & "/" & DataCompleanni.Day.ToString & "/" & DataCompleanni.Year.ToString
+                If DateTime.TryParse(Y1, Data) = True Then
+                    Mese = DataCompleanni.Month
+                    Giorno = DataCompleanni.Day
+                Else
+                    Giorno = DataCompleanni.Month
+                    Mese = DataCompleanni.Day
+                End If
+                If Compiler.Month = Giorno And Compiler.Day = Mese Then
+                    If lettore2.Item(1).ToString.TrimEnd(" ").Length > 0 Then
+                        Messaggio = Messaggio & "(" & lettore2.Item(1).ToString & ")" & lettore2.Item(2).ToString & " " & lettore2.Item(3).ToString & vbCr
+                    Else
+                        Messaggio = Messaggio & lettore2.Item(2).ToString & " " & lettore2.Item(3).ToString & vbCr
+                    End If
+                End If
+            Next
+            Messaggio = Messaggio & vbCr & "Tanti Auguri anche da TORVALIO!"
+            If Messaggio.Length > 62 Then
+                MsgBox(Messaggio, MsgBoxStyle.Information, "Avviso Compleanni")
+            End If
+            lettore2.Close()
+        End If
+        If objConnection.State = ConnectionState.Open Then
+            objConnection.Close()
+        End If
+    End Sub
+End Class
