@@ -1,0 +1,6 @@
+Public Class FatturePA12
+
+    Public Sub TabFtPa12()
+    End Sub
+
+End Class

@@ -1,0 +1,6 @@
+Public Class FatturePR12
+
+    Public Sub TabFtPr12()
+    End Sub
+
+End Class
