@@ -435,4 +435,7 @@ Partial Public Class AggiornamentoListini
   End Sub
 #End Region
 
+
+    Private Sub ImportaFileMarchon2()
+    End Sub
 End Class

@@ -531,4 +531,7 @@ Partial Public Class AggiornamentoListini
         MsgBox("Listini LuxOttica Aggiornati!", MsgBoxStyle.Information)
     End Sub
 
+
+    Private Sub CaricaDatiPolar()
+    End Sub
 End Class

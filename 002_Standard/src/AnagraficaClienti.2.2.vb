@@ -288,4 +288,29 @@ errore:
 
 
 
+
+    Private Sub stampapraivacy()
+        On Error Resume Next
+        If objConnection.State = ConnectionState.Closed Then
+            objConnection.Open()
+        End If
+        Dim comando3 As New OleDbCommand("SELECT count(*) FROM DatiFatture", objConnection)
+        Dim reader As OleDbDataReader = comando3.ExecuteReader()
+        reader.Read()
+        Dim totaleimg As Integer = reader.Item(0)
+        reader.Close()
+        If totaleimg = 0 Then
+            MsgBox("Non sono ancora stati inseriti" & vbCr & "i propri dati di intestazione!" & vbCr & _
+                   vbCr & "La stampa non riporterà l'intestazione.", MsgBoxStyle.Exclamation)
+        End If
+        If objConnection.State = ConnectionState.Open Then
+            objConnection.Close()
+        End If
+        PrintPreviewDialog1 = New PrintPreviewDialog
+        PrintPreviewDialog1.Document = PrintDocument1
+        If Principale.TextBox8.Text <> "" Then
+            PrintPreviewDialog1.Document.PrinterSettings.PrinterName = Principale.TextBox8.Text
+        End If
+        PrintPreviewDialog1.ShowDialog()
+    End Sub
 End Class

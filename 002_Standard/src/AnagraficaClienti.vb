@@ -57,6 +57,7 @@ Partial Public Class AnagraficaClienti
     Friend WithEvents Button14 As System.Windows.Forms.Button
     Friend WithEvents FolderBrowserDialog2 As System.Windows.Forms.FolderBrowserDialog
     Public WithEvents TCP00A As System.Net.WebClient
+    Dim AperturaCliente As Integer
 
     Private Sub AnagraficaClienti_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
         If AperturaCliente = 0 Then

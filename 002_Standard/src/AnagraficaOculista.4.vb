@@ -235,4 +235,230 @@ Erroreloaddati:
             ImportaVCF()
         End If
     End Sub
+
+    Private Sub ImportaVCF()
+        OpenFileDialog1.Filter = "File rubrica (vcf)|*.vcf"
+        Dim VersioneVCF As String = ""
+        If OpenFileDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
+            Dim Cognome As String
+            Dim Nome As String
+            Dim vcfFile As String = OpenFileDialog1.FileName
+            Dim NomeCompleto As String
+            Dim TelCell As String
+            Dim TelHome As String
+            Dim TelWork As String
+            Dim RiempitoIN As Boolean
+            Dim FileLetto As String
+            FileLetto = System.IO.File.ReadAllText(vcfFile)
+            If FileLetto.Contains("BEGIN:VCARD") And FileLetto.Contains("END:VCARD") And FileLetto.Contains("N:") And (FileLetto.Contains("CELLULARE") Or FileLetto.Contains("TEL")) Then
+                If FileLetto.Contains("VERSION:2.1") Then VersioneVCF = "2.1"
+                If FileLetto.Contains("VERSION:3.0") Then VersioneVCF = "3.0"
+                If VersioneVCF = "" Then
+                    If MsgBox("La versione del file vCard non è tra quelle importabili." + vbCrLf + "Provare comunque ad importare i dati?" + vbCrLf + vbCrLf + "Si consiglia di esportare il Database prima di procedere perchè l'operazione non è reversibile.", MsgBoxStyle.YesNo) = MsgBoxResult.No Then Exit Sub
+                    VersioneVCF = "2.1"
+                End If
+            Else
+                MsgBox("File non conforme!", MsgBoxStyle.Critical)
+                Exit Sub
+            End If
+            Dim ContatoreClientiAggiunti As Integer = 0
+            If System.IO.File.Exists(Application.StartupPath + "\VCFTemp.txt") Then System.IO.File.Delete(Application.StartupPath + "\VCFTemp.txt")
+            System.IO.File.AppendAllText(Application.StartupPath + "\VCFTemp.txt", FileLetto)
+            Dim objReader As New System.IO.StreamReader(Application.StartupPath + "\VCFTemp.txt")
+            Dim sLine As String = ""
+            Nome = ""
+            Cognome = ""
+            NomeCompleto = ""
+            TelCell = ""
+            TelHome = ""
+            TelWork = ""
+            RiempitoIN = False
+            If objConnection.State = ConnectionState.Closed Then objConnection.Open()
+            Do
+                sLine = objReader.ReadLine()
+                If Not sLine Is Nothing Then
+                    If sLine.Contains("BEGIN:VCARD") Then
+                        Nome = ""
+                        Cognome = ""
+                        TelCell = ""
+                        TelHome = ""
+                        TelWork = ""
+                        NomeCompleto = ""
+                        RiempitoIN = False
+                    Else
+
+
+                        If RadioButton6.Checked = True Then
+                            If sLine.Contains("N:") And sLine.Contains(";") And RiempitoIN = False Then
+                                Dim ValSuCognome As String = sLine.Replace("N:", "")
+                                Cognome = ValSuCognome.Split(";")(0)
+                                If Cognome.ToUpper = "DI" Or Cognome.ToUpper = "DE" Or Cognome.ToUpper = "DEL" Or Cognome.ToUpper = "LA" Or Cognome.ToUpper = "LE" Or Cognome.ToUpper = "DA" Or Cognome.ToUpper = "DAL" Then
+                                    Cognome = Cognome + " " + sLine.Replace("N:", "").Split(";")(1)
+                                    For I = 0 To sLine.Replace("N:", "").Split(";").Length - 1
+                                        If I <> 0 And I <> 1 Then
+                                            If sLine.Replace("N:", "").Split(";")(I) <> "" Then Nome = Nome + sLine.Replace("N:", "").Split(";")(I) + " "
+                                        End If
+                                    Next I
+                                Else
+                                    For I = 0 To sLine.Replace("N:", "").Split(";").Length - 1
+                                        If I <> 0 Then
+                                            If sLine.Replace("N:", "").Split(";")(I) <> "" Then Nome = Nome + sLine.Replace("N:", "").Split(";")(I) + " "
+                                        End If
+                                    Next I
+                                End If
+                                Nome = Nome.TrimEnd(" ")
+                                If Nome <> "" Then
+                                    RiempitoIN = True
+                                Else
+                                    If Cognome <> "" Then
+                                        If Cognome.Contains(" ") Then
+                                            If Cognome.Split(" ").Length > 2 Then
+                                                Nome = Cognome.Split(" ")(2)
+                                                Cognome = Cognome.Split(" ")(0) + " " + Cognome.Split(" ")(1)
+                                            Else
+                                                Nome = Cognome.Split(" ")(1)
+                                                Cognome = Cognome.Split(" ")(0)
+                                            End If
+                                            RiempitoIN = True
+                                        Else
+                                            RiempitoIN = True
+                                        End If
+                                        RiempitoIN = True
+                                    Else
+                                        RiempitoIN = False
+                                    End If
+                                End If
+                            End If
+                        End If
+                        If RadioButton7.Checked = True Then
+                            If sLine.Contains("N:") And sLine.Contains(";") And RiempitoIN = False Then
+                                Dim ValSuCognome As String = sLine.Replace("N:", "")
+                                Cognome = ValSuCognome.Split(";")(0)
+                                If Cognome.ToUpper = "DI" Or Cognome.ToUpper = "DE" Or Cognome.ToUpper = "DEL" Or Cognome.ToUpper = "LA" Or Cognome.ToUpper = "LE" Or Cognome.ToUpper = "DA" Or Cognome.ToUpper = "DAL" Then
+                                    Cognome = Cognome + " " + sLine.Replace("N:", "").Split(";")(1)
+                                    For I = 0 To sLine.Replace("N:", "").Split(";").Length - 1
+                                        If I <> 0 And I <> 1 Then
+                                            If sLine.Replace("N:", "").Split(";")(I) <> "" Then Nome = Nome + sLine.Replace("N:", "").Split(";")(I) + " "
+                                        End If
+                                    Next I
+                                Else
+                                    For I = 0 To sLine.Replace("N:", "").Split(";").Length - 1
+                                        If I <> 0 Then
+                                            If sLine.Replace("N:", "").Split(";")(I) <> "" Then Nome = Nome + sLine.Replace("N:", "").Split(";")(I) + " "
+                                        End If
+                                    Next I
+                                End If
+                                Nome = Nome.TrimEnd(" ")
+                                If Nome <> "" Then
+                                    RiempitoIN = True
+                                Else
+                                    If Cognome <> "" Then
+                                        If Cognome.Contains(" ") Then
+                                            If Cognome.Split(" ").Length > 2 Then
+                                                Nome = Cognome.Split(" ")(2)
+                                                Cognome = Cognome.Split(" ")(0) + " " + Cognome.Split(" ")(1)
+                                            Else
+                                                Nome = Cognome.Split(" ")(1)
+                                                Cognome = Cognome.Split(" ")(0)
+                                            End If
+                                            RiempitoIN = True
+                                        Else
+                                            RiempitoIN = True
+                                        End If
+                                        RiempitoIN = True
+                                    Else
+                                        RiempitoIN = False
+                                    End If
+                                End If
+                                Dim temp As String = Nome
+                                Nome = Cognome
+                                Cognome = temp
+                            End If
+                        End If
+
+                        If RadioButton8.Checked = True Then
+                            If sLine.Contains("FN:") And sLine.Contains(";") = False Then
+                                NomeCompleto = sLine.Replace("FN:", "")
+                                Cognome = ""
+                                Nome = ""
+                                RiempitoIN = True
+                            End If
+                        Else
+                            If sLine.Contains("FN:") And sLine.Contains(";") = False And RiempitoIN = False Then
+                                NomeCompleto = sLine.Replace("FN:", "")
+                                RiempitoIN = True
+                            End If
+                        End If
+
+                        If VersioneVCF = "2.1" Then
+                            If sLine.Contains("TEL;") Then
+                                sLine = sLine.Replace("VOICE;", "")
+                                If sLine.Contains("TEL;CELLULARE:") Then TelCell = sLine.Replace("TEL;CELLULARE:", "")
+                                If sLine.Contains("TEL;CELL:") Then TelCell = sLine.Replace("TEL;CELL:", "")
+                                If sLine.Contains("TEL;HOME:") Then TelHome = sLine.Replace("TEL;HOME:", "")
+                                If sLine.Contains("TEL;WORK:") Then TelWork = sLine.Replace("TEL;WORK:", "")
+                                If sLine.Contains("TEL;") And sLine.Contains(":") And sLine.Contains("WORK:") = False And sLine.Contains("HOME:") = False And sLine.Contains("CELL:") = False And sLine.Contains("CELLULARE:") = False Then
+                                    Dim StrNumero As String = ""
+                                    For I = 0 To sLine.Length - 1
+                                        If IsNumeric(sLine.Chars(I)) Then
+                                            StrNumero = StrNumero + sLine.Chars(I)
+                                        End If
+                                    Next I
+                                    TelCell = StrNumero
+                                    TelHome = StrNumero
+                                End If
+                            End If
+                        End If
+                        If VersioneVCF = "3.0" Then
+                            If sLine.Contains("TEL;") Then
+                                sLine = sLine.Replace("type=", "").Replace(";waid=", ":")
+                                sLine = sLine.Replace("VOICE;", "")
+                                If sLine.Contains("TEL;CELLULARE:") Or sLine.Contains("TEL;Cellulare:") Then TelCell = sLine.Replace("TEL;CELLULARE:", "").Replace("TEL;Cellulare:", "")
+                                If sLine.Contains("TEL;CELL:") Or sLine.Contains("TEL;Cell:") Then TelCell = sLine.Replace("TEL;CELL:", "").Replace("TEL;Cell:", "")
+                                If sLine.Contains("TEL;HOME:") Or sLine.Contains("TEL;Home:") Then TelHome = sLine.Replace("TEL;HOME:", "").Replace("TEL;Home:", "")
+                                If sLine.Contains("TEL;WORK:") Or sLine.Contains("TEL;Work:") Then TelWork = sLine.Replace("TEL;WORK:", "").Replace("TEL;Work:", "")
+                                If sLine.Contains("TEL;") And sLine.Contains(":") And sLine.Contains("WORK:") = False And sLine.Contains("HOME:") = False And sLine.Contains("CELL:") = False And sLine.Contains("CELLULARE:") = False Then
+                                    If TelCell <> "" Or TelHome <> "" Or TelWork <> "" Then GoTo esci_qua
+                                    Dim StrNumero As String = ""
+                                    For I = 0 To sLine.Length - 1
+                                        If sLine.Chars(I) = ":" And StrNumero <> "" Then Exit For
+                                        If IsNumeric(sLine.Chars(I)) Then
+                                            StrNumero = StrNumero + sLine.Chars(I)
+                                        End If
+                                    Next I
+                                    TelCell = StrNumero
+                                    TelHome = StrNumero
+                                End If
+esci_qua:                       If TelCell <> "" Then If TelCell.Contains(":+39") Then TelCell = TelCell.Split(":")(0)
+                                If TelHome <> "" Then If TelHome.Contains(":+39") Then TelHome = TelHome.Split(":")(0)
+                                If TelWork <> "" Then If TelWork.Contains(":+39") Then TelWork = TelWork.Split(":")(0)
+                            End If
+                        End If
+
+
+                        If (((Cognome <> "" And Nome <> "") Or NomeCompleto <> "") And (TelCell <> "" Or TelHome <> "" Or TelWork <> "")) And sLine.Contains("END:VCARD") Then
+                            ContatoreClientiAggiunti += AnagraficaClienti.InsClienteDaRubrica(NomeCompleto, Nome, Cognome, TelCell, TelHome, TelWork)
+                            Nome = ""
+                            Cognome = ""
+                            TelCell = ""
+                            TelHome = ""
+                            TelWork = ""
+                            NomeCompleto = ""
+                            RiempitoIN = False
+                        End If
+
+                    End If
+                End If
+            Loop Until sLine Is Nothing
+            objReader.Dispose()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
+            MsgBox("Importati " & ContatoreClientiAggiunti & " contatti dalla rubrica.", MsgBoxStyle.Information)
+            clearlista()
+            riempilista()
+            EvidenziaLinea()
+        Else
+            MsgBox("Operazione annullata dall'utente.", MsgBoxStyle.Information)
+            Exit Sub
+        End If
+    End Sub
 End Class

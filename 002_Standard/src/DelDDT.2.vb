@@ -6,6 +6,10 @@ Partial Public Class DelDDT
 
     Private NumeroRighe As Integer
     Private NumPagine As Integer
+    Private NumPagParziale As Integer = 1
+    Private STARTC As Integer
+    Private ENDC As Integer
+    Private RIGHEfatte As Integer
     Friend WithEvents PrintPreviewDialog1 As System.Windows.Forms.PrintPreviewDialog
     Friend WithEvents PrintDocument1 As System.Drawing.Printing.PrintDocument
     Friend WithEvents Label29 As System.Windows.Forms.Label

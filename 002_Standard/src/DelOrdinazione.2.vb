@@ -14,6 +14,10 @@ Partial Public Class DelOrdinazione
 
     Dim NumeroRighe As Integer
     Dim NumPagine As Integer
+    Dim NumPagParziale As Integer = 1
+    Dim STARTC As Integer
+    Dim ENDC As Integer
+    Dim RIGHEfatte As Integer
 
     Friend WithEvents PrintDocument1 As System.Drawing.Printing.PrintDocument
     Friend WithEvents PrintPreviewDialog1 As System.Windows.Forms.PrintPreviewDialog

@@ -11,6 +11,11 @@ Partial Public Class DelPreventivo
     Dim GIORNO As Integer
     Dim NumeroRighe As Integer
     Dim NumPagine As Integer
+    Dim CLIENTE() As Integer
+    Dim NumPagParziale As Integer = 1
+    Dim STARTC As Integer
+    Dim ENDC As Integer
+    Dim RIGHEfatte As Integer
     ''' <summary>
     ''' Fallback VAT rates that RiempicomboIVA shows when the quote's own rates cannot be read.
     ''' </summary>

@@ -7,6 +7,13 @@ Partial Public Class DelRicevutaFiscale
     Dim STARTC As Integer
     Dim ENDC As Integer
     Dim NumPagine As Integer
+    Dim CLIENTE() As Integer
+    Dim NumPagParziale As Integer = 1
+    Dim GIORNO As Integer
+    Dim FIVA1 As Integer
+    Dim FIVA2 As Integer
+    Dim FIVA3 As Integer
+    Dim FIVA4 As Integer
     Dim RIGHEfatte As Integer
     Dim RigaI As Integer
     Dim RigheAssegnatePerPagina As Integer

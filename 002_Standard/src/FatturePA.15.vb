@@ -476,4 +476,48 @@ Partial Public Class FatturePA
 
     End Sub
 
+
+    ''' <summary>
+    ''' Aggiorna le spunte di avanzamento: PdA (TextBox369) Zippato, Firmato, Marcato, Archiviato e
+    ''' Chiuso; iPdA (TextBox373) Firmato, Marcato, Archiviato.
+    ''' </summary>
+    Private Sub aggiornaCheck()
+        CheckBox65.Checked = False : CheckBox66.Checked = False : CheckBox67.Checked = False : CheckBox68.Checked = False
+        CheckBox69.Checked = False : CheckBox70.Checked = False : CheckBox71.Checked = False : CheckBox72.Checked = False
+        Try
+            If objConnection.State = ConnectionState.Closed Then objConnection.Open()
+            Dim comando As OleDbCommand
+            Dim lettore As OleDbDataReader
+            If TextBox369.Text <> "" Then
+                comando = New OleDbCommand("SELECT Zippato,Firmato,Marcato,Archiviato,Chiuso FROM PdA WHERE ID=?", objConnection)
+                comando.Parameters.AddWithValue("?", TextBox369.Text)
+                lettore = comando.ExecuteReader()
+                If lettore.Read() Then
+                    CheckBox65.Checked = StatoAttivo(lettore.Item(0))
+                    CheckBox66.Checked = StatoAttivo(lettore.Item(1))
+                    CheckBox67.Checked = StatoAttivo(lettore.Item(2))
+                    CheckBox68.Checked = StatoAttivo(lettore.Item(3))
+                    CheckBox69.Checked = StatoAttivo(lettore.Item(4))
+                End If
+                lettore.Close()
+            End If
+            If TextBox373.Text <> "" Then
+                comando = New OleDbCommand("SELECT Firmato,Marcato,Archiviato FROM iPdA WHERE ID=?", objConnection)
+                comando.Parameters.AddWithValue("?", TextBox373.Text)
+                lettore = comando.ExecuteReader()
+                If lettore.Read() Then
+                    CheckBox70.Checked = StatoAttivo(lettore.Item(0))
+                    CheckBox71.Checked = StatoAttivo(lettore.Item(1))
+                    CheckBox72.Checked = StatoAttivo(lettore.Item(2))
+                End If
+                lettore.Close()
+            End If
+        Catch ex As Exception
+        End Try
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
+    End Sub
+
+    Private Function StatoAttivo(ByVal Valore As Object) As Boolean
+        Return Valore.ToString <> "" And Valore.ToString <> "NO"
+    End Function
 End Class

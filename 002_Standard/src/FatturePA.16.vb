@@ -516,4 +516,21 @@ Partial Public Class FatturePA
         ' This runs even when ArchiviaPdA did not complete.
         aggiornaCheck()
     End Sub
+
+    ''' <summary>
+    ''' Registra il PdA (TextBox369) come archiviato, con il nome dell'archivio di conservazione indicato.
+    ''' </summary>
+    Private Sub ArchiviaPdA()
+        Dim NomeArchivio As String = InputBox("Indicare il nome dell'archivio in cui è conservato il PdA.", "Archiviazione PdA", "")
+        If NomeArchivio = "" Then
+            MsgBox("Operazione Annullata!", MsgBoxStyle.Exclamation)
+            Exit Sub
+        End If
+        If objConnection.State = ConnectionState.Closed Then objConnection.Open()
+        Dim oleAggiornaDatabase As New OleDbCommand("UPDATE PdA SET Archiviato='SI',NomeArchivio=? WHERE ID=?", objConnection)
+        oleAggiornaDatabase.Parameters.AddWithValue("?", NomeArchivio)
+        oleAggiornaDatabase.Parameters.AddWithValue("?", TextBox369.Text)
+        Dim oleDatTesto As OleDbDataAdapter = oleAggiornaDatabase.ExecuteScalar
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
+    End Sub
 End Class

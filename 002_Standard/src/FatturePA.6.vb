@@ -786,4 +786,52 @@ Partial Public Class FatturePA
         CalcolaPrezzoTotaleLinea()
     End Sub
 
+
+    ''' <summary>
+    ''' Rigenera l'anteprima in chiaro e l'XML e li mostra in TextBox2 e TextBox172.
+    ''' </summary>
+    Private Sub AggiornaVisulizzazioni()
+        AggiornaVisulizzazioni2()
+    End Sub
+
+    Private Sub AggiornaVisulizzazioni2()
+        VisualizzazioneCiaro()
+        VisualizzazioneXML()
+        TextBox2.Text = VARTextbox2
+        TextBox172.Text = VARTextbox172
+    End Sub
+
+    ''' <summary>
+    ''' PrezzoTotale della linea (TextBox165) = Quantità (TextBox157, se indicata) x PrezzoUnitario (TextBox162).
+    ''' </summary>
+    Private Sub CalcolaPrezzoTotaleLinea()
+        Dim Quantita As Double = 1
+        If TextBox157.Text <> "" And TextBox157.Text <> "0.00" Then Quantita = Val(TextBox157.Text)
+        Dim Totale As Double = Math.Round(Quantita * Val(TextBox162.Text), 2)
+        TextBox165.Text = NumeroConDecimali(Totale.ToString(System.Globalization.CultureInfo.InvariantCulture))
+    End Sub
+
+    Public Function RicavaPaese(ByVal codice As String)
+        Dim objCmd As OleDb.OleDbCommand
+        Dim StringaStato As String = ""
+        If objConnectionFTPA.State = ConnectionState.Closed Then objConnectionFTPA.Open()
+        Dim strSQLdett As Object = "SELECT count(*) FROM ISO31661ALPHA2 WHERE codice=?"
+        objCmd = New OleDb.OleDbCommand(strSQLdett, objConnectionFTPA)
+        objCmd.Parameters.AddWithValue("?", codice)
+        Dim objReader As OleDb.OleDbDataReader = objCmd.ExecuteReader()
+        objReader.Read()
+        Dim counter As Integer = objReader(0)
+        objReader.Close()
+        If counter > 0 Then
+            strSQLdett = "SELECT stato FROM ISO31661ALPHA2 WHERE codice=?"
+            Dim objCmdR As New OleDb.OleDbCommand(strSQLdett, objConnectionFTPA)
+            objCmdR.Parameters.AddWithValue("?", codice)
+            Dim objReaderL As OleDb.OleDbDataReader = objCmdR.ExecuteReader()
+            objReaderL.Read()
+            StringaStato = objReaderL(0).ToString
+            objReaderL.Close()
+        End If
+        If objConnectionFTPA.State = ConnectionState.Open Then objConnectionFTPA.Close()
+        Return StringaStato
+    End Function
 End Class

@@ -621,4 +621,28 @@ Partial Public Class FatturePA
 #End Region
 
 
+
+    Private Sub AggiungiScontoMaggiornazioneDettaglioLinea()
+        DataGridView16.Rows.Add(1)
+        DataGridView16.Item(0, DataGridView16.RowCount - 1).Value = DataGridView16.RowCount - 1
+        DataGridView16.Item(1, DataGridView16.RowCount - 1).Value = TextBox41.Text
+        DataGridView16.Item(2, DataGridView16.RowCount - 1).Value = ComboBox27.Text
+        DataGridView16.Item(3, DataGridView16.RowCount - 1).Value = ComboBox21.Text
+        DataGridView16.Item(4, DataGridView16.RowCount - 1).Value = TextBox164.Text
+        DataGridView16.Item(5, DataGridView16.RowCount - 1).Value = TextBox163.Text
+        TabControl9.SelectedTab = TabPage46
+        TabControl5.SelectedTab = TabPage34
+        MsgBox("Dati Inseriti.", MsgBoxStyle.Information)
+    End Sub
+
+    Private Sub ResetScontoMaggiornazioneDettaglioLinea()
+        Try
+            ComboBox27.SelectedIndex = ComboBox27.SelectionStart
+        Catch ex As Exception
+            ComboBox27.Text = ""
+        End Try
+        ComboBox21.Text = ""
+        TextBox164.Text = "0.00"
+        TextBox163.Text = "0.00"
+    End Sub
 End Class

@@ -657,4 +657,30 @@ Partial Public Class FatturePA
 
 #End Region
 
+
+    ''' <summary>
+    ''' Elenca i documenti salvati (DocFtPA) in DataGridView20: ID, Numero, Anno.
+    ''' </summary>
+    Private Sub RiempiGrigliaDocumenti()
+        DataGridView20.Rows.Clear()
+        If objConnection.State = ConnectionState.Closed Then objConnection.Open()
+        Dim cmd As New OleDb.OleDbCommand("SELECT count(*) FROM DocFtPA", objConnection)
+        Dim rd As OleDb.OleDbDataReader = cmd.ExecuteReader()
+        rd.Read()
+        Dim Conta As Integer = rd.Item(0)
+        rd.Close()
+        If Conta > 0 Then
+            cmd = New OleDb.OleDbCommand("SELECT ID,Numero,Anno FROM DocFtPA ORDER BY Anno DESC, Numero DESC", objConnection)
+            rd = cmd.ExecuteReader()
+            For i As Integer = 0 To Conta - 1
+                rd.Read()
+                DataGridView20.Rows.Add(1)
+                DataGridView20.Item(0, i).Value = rd.Item(0)
+                DataGridView20.Item(1, i).Value = rd.Item(1)
+                DataGridView20.Item(2, i).Value = rd.Item(2)
+            Next
+            rd.Close()
+        End If
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
+    End Sub
 End Class

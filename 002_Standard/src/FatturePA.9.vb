@@ -2,6 +2,27 @@ Partial Public Class FatturePA
     Inherits System.Windows.Forms.Form
 
     Dim objConnection As System.Data.OleDb.OleDbConnection
+    Dim objConnectionFTPA As New System.Data.OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Application.StartupPath & "\FTPADB.mdb;Persist Security Info=False")
+    Dim DatiGeneraliNum As Integer = 0
+    Dim UNO As Integer = 0
+    Dim ValoreTemp As Double = 0
+    Dim VARCombobox1 As String = ""
+    Dim VARCombobox2 As String = ""
+    Dim VARCombobox3 As String = ""
+    Dim VARCombobox4 As String = ""
+    Dim VARCombobox5 As String = ""
+    Dim VARCombobox6 As String = ""
+    Dim VARCombobox7 As String = ""
+    Dim VARCombobox8 As String = ""
+    Dim VARCombobox9 As String = ""
+    Dim VARCombobox10 As String = ""
+    Dim VARCombobox15 As String = ""
+    Dim VARCombobox16 As String = ""
+    Dim VARTextbox2 As String = ""
+    Dim VARTextbox172 As String = ""
+    Dim NewNum As Integer = 0
+    Dim CLIENTE() As Integer
+    Dim Tronca As Boolean = False
 
     ''' <summary>
     ''' Saves the document identified by the number in TextBox57 and the year in TextBox147. An
@@ -267,4 +288,32 @@ Partial Public Class FatturePA
 
     End Sub
 
+
+    Private Sub UpFatturaOnLine()
+    End Sub
+
+    Private Sub SbloccaFattureOnline()
+        Dim ConnectionStringRemoto = "Data Source=" & Principale.TextBoxDominioFatture.Text & ";Database=" & Principale.TextBoxDataBaseFatture.Text & ";User=" & Principale.TextBoxUserFatture.Text & ";Password=" & Principale.TextBoxPassFatture.Text & ";Connect Timeout=30;"
+        Dim ConOnline As New MySql.Data.MySqlClient.MySqlConnection(ConnectionStringRemoto)
+        Try
+            If ConOnline.State = ConnectionState.Closed Then ConOnline.Open()
+            Dim SQLLv As String = "SELECT count(*) FROM `TABBloccoFatture` WHERE `Circuito`=@Circuito "
+            Dim CmdIdTot As New MySql.Data.MySqlClient.MySqlCommand(SQLLv, ConOnline)
+            CmdIdTot.Parameters.AddWithValue("@Circuito", Principale.TextBoxCircuitoFatture.Text)
+            Dim ReadIdTot As MySql.Data.MySqlClient.MySqlDataReader = CmdIdTot.ExecuteReader()
+            ReadIdTot.Read()
+            Dim esisteRiga As Integer = CInt(ReadIdTot(0))
+            ReadIdTot.Close()
+            If esisteRiga > 0 Then
+                SQLLv = "UPDATE TABBloccoFatture SET Blocco='0' WHERE Circuito=@Circuito"
+                Dim CmdSblocca As New MySql.Data.MySqlClient.MySqlCommand(SQLLv, ConOnline)
+                CmdSblocca.Parameters.AddWithValue("@Circuito", Principale.TextBoxCircuitoFatture.Text)
+                Dim ReadSblocca As MySql.Data.MySqlClient.MySqlDataAdapter = CmdSblocca.ExecuteScalar()
+            End If
+            If ConOnline.State = ConnectionState.Open Then ConOnline.Close()
+        Catch ex As Exception
+            MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
+            System.IO.File.AppendAllText(Application.StartupPath & "\Error.log", Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
+        End Try
+    End Sub
 End Class

@@ -27,6 +27,9 @@ Partial Public Class FatturePAFast
 
     Dim VARCombobox1 As String
     Dim VARCombobox7 As String
+    Dim VARTextBox172 As String = ""
+    Dim EsiIVA As String = "I"
+    Dim FIVA1, FIVA2, FIVA3, FIVA4 As Integer
     ''' <summary>
     ''' 0 means numerofattura works out the next number. Any other value is shown as the invoice
     ''' number as is.

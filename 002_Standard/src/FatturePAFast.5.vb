@@ -533,4 +533,65 @@ Errore:
 
     End Sub
 
+
+    ''' <summary>
+    ''' Aliquote IVA in uso (FIVA1..FIVA4), dalle impostazioni della finestra principale.
+    ''' </summary>
+    Private Sub CaricaIVA()
+        FIVA1 = CInt(Val(Principale.IVA1.Text))
+        FIVA2 = CInt(Val(Principale.IVA2.Text))
+        FIVA3 = CInt(Val(Principale.IVA3.Text))
+        FIVA4 = CInt(Val(Principale.IVA4.Text))
+    End Sub
+
+    ''' <summary>
+    ''' Come sistemadecimali, ma sulla riga corrente (quella appena modificata).
+    ''' </summary>
+    Private Sub sistemadecimaliMOD()
+        If DataGridView1.CurrentRow Is Nothing Then Exit Sub
+        Dim Riga As Integer = DataGridView1.CurrentRow.Index
+        For Each Colonna As Integer In New Integer() {4, 5, 7, 8}
+            Dim TGenericoSD As String = DataGridView1.Rows(Riga).Cells(Colonna).Value.ToString.Replace(".", ",")
+            Dim decimali As String
+            If UBound(Split(TGenericoSD, ",")) = 1 Then
+                If TGenericoSD.LastIndexOf(",") = TGenericoSD.Length - 2 Then
+                    decimali = "0"
+                ElseIf TGenericoSD.LastIndexOf(",") = TGenericoSD.Length - 1 Then
+                    decimali = "00"
+                Else
+                    decimali = ""
+                End If
+            Else
+                decimali = ",00"
+            End If
+            DataGridView1.Rows(Riga).Cells(Colonna).Value = TGenericoSD & decimali
+        Next
+    End Sub
+
+    Private Sub inserisciriga()
+    End Sub
+
+    Private Sub modificariga()
+    End Sub
+
+    Private Sub ControllaCassa()
+    End Sub
+
+    Private Sub ControllaRitenuta()
+    End Sub
+
+    Private Sub ResetDestinatario()
+    End Sub
+
+    Private Sub ResetRitenuta()
+    End Sub
+
+    Private Sub ResetPrevidenza()
+    End Sub
+
+    Private Sub MODIFICADOCUMENTO()
+    End Sub
+
+    Private Sub SalvaFtPR()
+    End Sub
 End Class

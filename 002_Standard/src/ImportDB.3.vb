@@ -250,4 +250,32 @@ Err_:
     End Sub
 
 
+
+    Private Sub CREA2()
+    End Sub
+
+    ''' <summary>
+    ''' Adegua le tabelle del server remoto, nello stesso ordine di Principale.AggiornaDBINTERNET.
+    ''' </summary>
+    Private Sub Adegua2()
+        i2TabFidelity()
+        i2Tab21Punti()
+        i2TabLentineScheda()
+        i2TabFatture()
+        i2TabScadenzario()
+        i2TabVisite()
+        i2TabFornitori()
+        i2TabOrdinazioni()
+        i2TabFattureR()
+        i2TabFattureR2()
+        i2TabFattureR3()
+        i2TabRicFisc()
+        i2TabReteOnLine()
+        i2TabAGG()
+        i2TabAllarme()
+        i2TabNumeroV()
+        i2TabPrivacy()
+        i2TabVisiteTI()
+        i2TabFattPrez3()
+    End Sub
 End Class

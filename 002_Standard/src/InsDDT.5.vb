@@ -410,4 +410,27 @@ ErrorHandler:
 
     End Sub
 
+
+    Private Sub emettifattura()
+    End Sub
+
+    Private Sub richiedistampa()
+        Dim test As MsgBoxResult = MsgBox("Si desidera stampare 2 copie del DDT appena emesso?", MsgBoxStyle.YesNo)
+        If test = MsgBoxResult.Yes Then
+            If DataGridView1.Rows.Count = 0 Then
+                NumPagine = 1
+                NumeroRighe = 0
+            Else
+                NumeroRighe = DataGridView1.Rows.Count
+                NumPagine = Int(1 + (DataGridView1.Rows.Count / 20 - 0.01))
+            End If
+            PrintPreviewDialog1 = New System.Windows.Forms.PrintPreviewDialog
+            PrintPreviewDialog1.Document = PrintDocument1
+            If Principale.TextBox8.Text <> "" Then
+                PrintPreviewDialog1.Document.PrinterSettings.PrinterName = Principale.TextBox8.Text
+            End If
+            PrintPreviewDialog1.Document.Print()
+            PrintPreviewDialog1.Document.Print()
+        End If
+    End Sub
 End Class

@@ -365,4 +365,10 @@ Errore:
 
     End Sub
 
+
+    Private Sub numerofattura()
+    End Sub
+
+    Private Sub inserisciriga()
+    End Sub
 End Class

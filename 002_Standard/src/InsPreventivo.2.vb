@@ -8,6 +8,10 @@ Partial Public Class InsPreventivo
 
     Dim NumeroRighe As Integer
     Dim NumPagine As Integer
+    Dim NumPagParziale As Integer = 1
+    Dim STARTC As Integer
+    Dim ENDC As Integer
+    Dim RIGHEfatte As Integer
 
     Friend WithEvents Label28 As System.Windows.Forms.Label
     Friend WithEvents RadioButton2 As System.Windows.Forms.RadioButton

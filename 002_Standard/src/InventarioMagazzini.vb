@@ -5,6 +5,16 @@ Imports System.Drawing.Printing
 Partial Public Class InventarioMagazzini
     Inherits System.Windows.Forms.Form
 
+    Dim objConnection As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Principale.TextBox5.Text & ";Persist Security Info=False")
+    Dim NumeroRighe As Integer
+    Dim NumPagine As Integer
+    Dim NumPagParziale As Integer = 1
+    Dim STARTC As Integer
+    Dim ENDC As Integer
+    Dim RIGHEfatte As Integer
+    Dim SAllert As Integer = 0
+    Dim SRighe As Object = 20
+
 
     ''' <summary>
     ''' Draws one page per call. Paging state lives in the shared fields STARTC, ENDC,

@@ -24,6 +24,7 @@ Partial Public Class ModFattura
     Private CLIENTE() As Integer
     Private NumeroRighe As Integer
     Private NumPagParziale As Integer
+    Private Immediata As Integer = 0
     Private STARTC As Integer
     Private ENDC As Integer
     Private NumPagine As Integer

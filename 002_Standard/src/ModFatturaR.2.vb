@@ -15,6 +15,7 @@ Partial Public Class ModFatturaR
     Private STARTC As Integer
     Private ENDC As Integer
     Private NumPagine As Integer
+    Private NumPagParziale As Integer = 1
     Private RIGHEfatte As Integer
     Private RigaI As Integer
     Private RigheAssegnatePerPagina As Integer

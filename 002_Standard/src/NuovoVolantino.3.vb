@@ -550,4 +550,7 @@ Partial Public Class NuovoVolantino
         DataGridView2.Rows.Clear()
     End Sub
 
+
+    Private Sub RiempiVolantiniStorico()
+    End Sub
 End Class

@@ -794,4 +794,30 @@ Partial Public Class PartitaDoppia
         End If
     End Sub
 
+
+    Private Sub ModificaSottoRag()
+        If objConnection.State = ConnectionState.Closed Then
+            objConnection.Open()
+        End If
+        Dim SQL As String
+        Dim objCmd As OleDbCommand
+        Dim objDa As OleDbDataAdapter
+        SQL = "UPDATE SottoRagContiPD SET Descrizione=? WHERE ID=?"
+        objCmd = New OleDbCommand(SQL, objConnection)
+        objCmd.Parameters.AddWithValue("@Descrizione", TextBox16.Text)
+        objCmd.Parameters.AddWithValue("@ID", CInt(TextBox17.Text))
+        objDa = objCmd.ExecuteScalar()
+        If objConnection.State = ConnectionState.Open Then
+            objConnection.Close()
+        End If
+        MsgBox("Sotto Raggruppamento Modificato.", vbInformation)
+    End Sub
+
+    Private Sub riempiiva()
+        ComboBox3.Items.Clear()
+        ComboBox3.Items.Add(Principale.IVA1.Text)
+        ComboBox3.Items.Add(Principale.IVA2.Text)
+        ComboBox3.Items.Add(Principale.IVA3.Text)
+        ComboBox3.Items.Add(Principale.IVA4.Text)
+    End Sub
 End Class

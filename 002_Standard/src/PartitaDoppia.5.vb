@@ -520,4 +520,112 @@ Partial Public Class PartitaDoppia
         RiempiTutto()
     End Sub
 
+
+    ''' <summary>
+    ''' Condizione aggiunta (dopo AND) alle query di PartitaDoppia. "1" non filtra nulla; il
+    ''' modulo non ha filtri di periodo, quindi la condizione ricevuta torna invariata.
+    ''' </summary>
+    Private Function ImpostaFiltro(ByVal filtro As String) As String
+        Return filtro
+    End Function
+
+    ''' <summary>
+    ''' Numero di aliquote IVA distinte dei movimenti di una provenienza: "F" fatture emesse, "R"
+    ''' fatture ricevute, "RC" ricevute fiscali, "S" vendite. Lascia objConnection aperta, come
+    ''' si aspettano le routine Riempi che la usano subito dopo.
+    ''' </summary>
+    Public Function NumIve(ByVal Tipo As String) As Integer
+        Dim Provenienza As String = ""
+        Select Case Tipo
+            Case "F"
+                Provenienza = "Fattura"
+            Case "R"
+                Provenienza = "FatturaR"
+            Case "RC"
+                Provenienza = "RicevuteFiscali"
+            Case "S"
+                Provenienza = "Scontrini"
+        End Select
+        If objConnection.State = ConnectionState.Closed Then objConnection.Open()
+        Dim strSQL As String = "SELECT count(*) FROM (SELECT distinct(IVA) FROM PartitaDoppia WHERE Provenienza=? AND " & ImpostaFiltro("1") & ")"
+        Dim objCommand As New OleDbCommand(strSQL, objConnection)
+        objCommand.Parameters.AddWithValue("?", Provenienza)
+        Dim objReader As OleDbDataReader = objCommand.ExecuteReader
+        objReader.Read()
+        NumIve = objReader(0)
+        objReader.Close()
+    End Function
+
+    ''' <summary>
+    ''' Ricarica l'elenco dei conti e i riepiloghi IVA dopo una modifica o cancellazione.
+    ''' </summary>
+    Private Sub RiempiTutto()
+        RiempiElencoConti()
+        RiempiIVAF()
+        RiempiIVAR()
+        RiempiIVARC()
+        RiempiIVAX()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
+    End Sub
+
+    ''' <summary>
+    ''' Salva sul movimento caricato (ID in TextBox36) i dati dei campi. Solo i movimenti inseriti a
+    ''' mano (IDProvenienza 0) si possono modificare.
+    ''' </summary>
+    Private Sub ModificaMovimento()
+        If objConnection.State = ConnectionState.Closed Then objConnection.Open()
+
+        Dim objCommand4 As New OleDbCommand("SELECT IDProvenienza,Provenienza FROM PartitaDoppia WHERE ID=?", objConnection)
+        objCommand4.Parameters.AddWithValue("?", CInt(TextBox36.Text))
+        Dim objReader4 As OleDbDataReader = objCommand4.ExecuteReader
+        objReader4.Read()
+        Dim IDProvenienza As Integer = objReader4(0)
+        Dim Provenienza As String = objReader4(1).ToString
+        objReader4.Close()
+        If IDProvenienza <> 0 Then
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
+            Select Case Provenienza
+                Case "Fattura"
+                    Provenienza = "Fatture Emesse"
+                Case "FatturaR"
+                    Provenienza = "Fatture Ricevute"
+                Case "RicevuteFiscali"
+                    Provenienza = "Ricevute Fiscali"
+                Case "Scontrini"
+                    Provenienza = "Vendita"
+            End Select
+            MsgBox("Il movimento proviene da " & Provenienza & " e non può essere modificato.", MsgBoxStyle.Exclamation)
+            Exit Sub
+        End If
+
+        Dim Movimento As String = ""
+        If RadioButton1.Checked = True Then Movimento = "Dare"
+        If RadioButton2.Checked = True Then Movimento = "Avere"
+        Dim Modalita As String = ComboBox2.Text
+        If RadioButton3.Checked = True Then Modalita = "Contanti"
+        If RadioButton4.Checked = True Then Modalita = "Assegni"
+        If RadioButton5.Checked = True Then Modalita = "Carta"
+        Dim Origine As String = "Extra"
+        If RadioButton8.Checked = True Then Origine = "Fattura"
+        If RadioButton9.Checked = True Then Origine = "FatturaR"
+        If RadioButton10.Checked = True Then Origine = "RicevutaFiscale"
+        If RadioButton12.Checked = True Then Origine = "Scontrini"
+
+        Dim strSQL As String = "UPDATE PartitaDoppia SET IDContoPD=?,Descrizione=?,Movimento=?,Modalita=?,Imponibile=?,IVA=?,DataReg=?,Provenienza=?,Nota=? WHERE ID=?"
+        Dim objCommand As New OleDbCommand(strSQL, objConnection)
+        objCommand.Parameters.AddWithValue("?", CInt(TextBox25.Text))
+        objCommand.Parameters.AddWithValue("?", TextBox22.Text)
+        objCommand.Parameters.AddWithValue("?", Movimento)
+        objCommand.Parameters.AddWithValue("?", Modalita)
+        objCommand.Parameters.AddWithValue("?", CDbl(TextBox24.Text))
+        objCommand.Parameters.AddWithValue("?", CDbl(ComboBox3.Text))
+        objCommand.Parameters.AddWithValue("?", DateTimePicker1.Value.Date)
+        objCommand.Parameters.AddWithValue("?", Origine)
+        objCommand.Parameters.AddWithValue("?", TextBox26.Text)
+        objCommand.Parameters.AddWithValue("?", CInt(TextBox36.Text))
+        Dim objDa As OleDbDataAdapter = objCommand.ExecuteScalar()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
+        Button15.Visible = False
+        MsgBox("Movimento Modificato.", vbInformation)
+    End Sub
 End Class

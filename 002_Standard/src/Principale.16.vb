@@ -653,4 +653,255 @@ err_ControlloSfondo:
             End If
         End Try
     End Sub
+#Region "AGGIORNAMENTI DI ARCHIVIO MySQL"
+
+    ''' <summary>
+    ''' MySQL copies of the Access upgrade steps in AggiornaDB001, run by AggiornaDBINTERNET on the
+    ''' server in TextBoxiIndirizzo/iDatabase. Same probe-and-create pattern as iTabBAdvisor.
+    ''' </summary>
+    Private Sub iTabFidelity()
+        iCreaTabellaSeManca("TessereFidelity", "create table TessereFidelity (ID INTEGER NOT NULL AUTO_INCREMENT primary key ,Codice VARCHAR(50), IDCliente VARCHAR(50),DataIN date,PuntiA1 int DEFAULT 0,PuntiA2 int DEFAULT 0,PuntiA3 int DEFAULT 0,PuntiA4 int DEFAULT 0,PuntiA5 int DEFAULT 0,PuntiA6 int DEFAULT 0,PuntiA7 int DEFAULT 0,PuntiA8 int DEFAULT 0,PuntiA9 int DEFAULT 0,PuntiA10 int DEFAULT 0,Note1 VARCHAR(255),Note2 VARCHAR(255),Note3 VARCHAR(255),Note4 VARCHAR(255))")
+    End Sub
+
+    Private Sub iTab21Punti()
+        Dim sql As String = "create table Scheda21Punti (ID INTEGER NOT NULL AUTO_INCREMENT primary key"
+        For i As Integer = 1 To 27
+            sql &= ", CampoA" & i & " VARCHAR(50)"
+        Next
+        iCreaTabellaSeManca("Scheda21Punti", sql & ")")
+    End Sub
+
+    Private Sub iTabLentineScheda()
+        iAggiungiColonneSeMancano("LentineScheda", "MaterialeD", "alter table LentineScheda add column MaterialeD VARCHAR(255) DEFAULT ''", "alter table LentineScheda add column MaterialeS VARCHAR(255) DEFAULT ''")
+    End Sub
+
+    Private Sub iTabFatture()
+        iAggiungiColonneSeMancano("Fatture", "Numerazione", "alter table Fatture add column Numerazione VARCHAR(50) DEFAULT ''")
+    End Sub
+
+    Private Sub iTabScadenzario()
+        iAggiungiColonneSeMancano("Scadenzario", "LAC", "alter table Scadenzario add column LAC int DEFAULT 0")
+        iAggiungiColonneSeMancano("Scadenzario", "VISITA", "alter table Scadenzario add column VISITA int DEFAULT 0")
+        iAggiungiColonneSeMancano("Scadenzario", "Buste", "alter table Scadenzario add column Buste int DEFAULT 0")
+    End Sub
+
+    Private Sub iTabVisite()
+        iAggiungiColonneSeMancano("Visite", "DataControllo", "alter table Visite add column DataControllo date", "UPDATE Visite SET DataControllo=Data")
+    End Sub
+
+    Private Sub iTabFornitori()
+        iAggiungiColonneSeMancano("Fornitori", "NomeMerce", "alter table Fornitori add column NomeMerce VARCHAR(255)", "UPDATE Fornitori SET NomeMerce=RagioneSociale")
+    End Sub
+
+    Private Sub iTabOrdinazioni()
+        iAggiungiColonneSeMancano("Ordinazioni", "Confermato", "alter table Ordinazioni add column Confermato VARCHAR(255) default 'NO'")
+    End Sub
+
+    Private Sub iTabFattureR()
+        If iCreaTabellaSeManca("FattureR", "create table FattureR (ID INTEGER NOT NULL AUTO_INCREMENT primary key ,Numero int, Giorno int, Mese int, Anno int, Pagamento VARCHAR(255), ST int, SIN int, SIM int, ARTIVA VARCHAR(50), Numerazione VARCHAR(50))") Then
+            iEsegui("create table ClienteFatturaR (Fattura int primary key ,RagSociale VARCHAR(255),Cognome VARCHAR(255),Nome VARCHAR(255),Città VARCHAR(255),Via VARCHAR(255),N VARCHAR(255),CAP VARCHAR(255),Piva VARCHAR(255),CF VARCHAR(255),Stato VARCHAR(255),Provincia VARCHAR(255),Intestazione VARCHAR(255))")
+            iEsegui("create table ContenutoFatturaR (ID INTEGER NOT NULL AUTO_INCREMENT primary key ,Fattura int,Descrizione VARCHAR(255),Un VARCHAR(255),Quantità int,PrezzoUni Double(19,2),AliquotaIVA double(19,4),Sconto Double(19,2),CODICE VARCHAR(255))")
+            iEsegui("create table IntestazioneFatturaR (Fattura int,Nome VARCHAR(255),Via VARCHAR(255),N VARCHAR(255),CAP VARCHAR(255),Citta VARCHAR(255),Stato VARCHAR(255),Piva VARCHAR(255),CF VARCHAR(255),Reg VARCHAR(255),Logo VARCHAR(255))")
+        End If
+    End Sub
+
+    Private Sub iTabFattureR2()
+        iAggiungiColonneSeMancano("FattureR", "NumeroR", "alter table FattureR add column NumeroR int default 0")
+    End Sub
+
+    Private Sub iTabFattureR3()
+        iAggiungiColonneSeMancano("FattureR", "NumeroRBis", "alter table FattureR add column NumeroRBis VARCHAR(255)", "UPDATE FattureR SET NumeroRBis=NumeroR")
+    End Sub
+
+    Private Sub iTabRicFisc()
+        If iCreaTabellaSeManca("RicevuteFiscali", "create table RicevuteFiscali (ID INTEGER NOT NULL AUTO_INCREMENT primary key ,Numero int, Giorno int, Mese int, Anno int, Pagamento VARCHAR(255), ST int, SIN int, SIM int, ARTIVA VARCHAR(50), Numerazione VARCHAR(50))") Then
+            iEsegui("create table ClienteRicevutaFiscale (Fattura int primary key ,RagSociale VARCHAR(255),Cognome VARCHAR(255),Nome VARCHAR(255),Città VARCHAR(255),Via VARCHAR(255),N VARCHAR(255),CAP VARCHAR(255),Piva VARCHAR(255),CF VARCHAR(255),Stato VARCHAR(255),Provincia VARCHAR(255),Intestazione VARCHAR(255))")
+            iEsegui("create table ContenutoRicevutaFiscale (ID INTEGER NOT NULL AUTO_INCREMENT primary key ,Fattura int,Descrizione VARCHAR(255),Un VARCHAR(255),Quantità int,PrezzoUni double(19,2),AliquotaIVA double(19,4),Sconto double(19,2),CODICE VARCHAR(255))")
+            iEsegui("create table IntestazioneRicevutaFiscale (Fattura int,Nome VARCHAR(255),Via VARCHAR(255),N VARCHAR(255),CAP VARCHAR(255),Citta VARCHAR(255),Stato VARCHAR(255),Piva VARCHAR(255),CF VARCHAR(255),Reg VARCHAR(255),Logo VARCHAR(255))")
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' As TabVisiteTI: SistemaVisite becomes 0 when some visit has an empty Sistema, else 1.
+    ''' </summary>
+    Private Sub iTabVisiteTI()
+        Dim Conn As New MySqlConnection("Data Source=" & TextBoxiIndirizzo.Text & ";Database=" & TextBoxiDatabase.Text & ";User=" & TextBoxiUser.Text & ";Password=" & TextBoxiPassword.Text & ";Connect Timeout=30;")
+        Try
+            If Conn.State = ConnectionState.Closed Then
+                Conn.Open()
+            End If
+            Dim sql As String
+            sql = "SELECT count(Sistema) FROM Visite"
+            Dim cmd As New MySqlCommand(sql, Conn)
+            Dim reader As MySqlDataReader = cmd.ExecuteReader()
+            reader.Read()
+            Dim conta = reader(0)
+            reader.Close()
+            sql = "SELECT count(Sistema) FROM Visite WHERE Sistema=''"
+            cmd = New MySqlCommand(sql, Conn)
+            reader = cmd.ExecuteReader()
+            reader.Read()
+            conta = reader(0)
+            reader.Close()
+            If conta > 0 Then
+                SistemaVisite.Text = 0
+            Else
+                SistemaVisite.Text = 1
+            End If
+            If Conn.State = ConnectionState.Open Then
+                Conn.Close()
+            End If
+        Catch ex As Exception
+            If Conn.State = ConnectionState.Closed Then
+                Conn.Open()
+            End If
+            Dim cmd As New MySqlCommand("alter table Visite add column Sistema VARCHAR(255)", Conn)
+            cmd.ExecuteScalar()
+            cmd = New MySqlCommand("UPDATE Visite SET Sistema=' '", Conn)
+            cmd.ExecuteScalar()
+            If Conn.State = ConnectionState.Open Then
+                Conn.Close()
+            End If
+        End Try
+    End Sub
+
+    Private Sub iTabFattPrez3()
+        For Each Tabella As String In New String() {"ContenutoFattura", "ContenutoFatturaR", "ContenutoRicevutaFiscale", "ContenutoOrdinazione", "ContenutoPreventivo"}
+            iAggiungiColonneSeMancano(Tabella, "Prez3", "alter table " & Tabella & " add column Prez3 double(19,4)", "UPDATE " & Tabella & " SET Prez3=PrezzoUni")
+        Next
+    End Sub
+
+    Private Sub iTabFattureMarchioCE()
+        iAggiungiColonneSeMancano("Fatture", "MarchioCE", "alter table Fatture add column MarchioCE VARCHAR(255) DEFAULT 'NO'", "UPDATE Fatture SET MarchioCE='NO'")
+    End Sub
+
+    Private Sub iTabModPointFidelity()
+        If iCreaTabellaSeManca("SetPointFidelity", "create table SetPointFidelity (ID INTEGER NOT NULL AUTO_INCREMENT primary key, Tipo VARCHAR(50), Valore double(19,4))") Then
+            iEsegui("INSERT INTO SetPointFidelity (Tipo,Valore) VALUES ('GOLD','10')")
+            iEsegui("INSERT INTO SetPointFidelity (Tipo,Valore) VALUES ('SILVER','1')")
+            iEsegui("INSERT INTO SetPointFidelity (Tipo,Valore) VALUES ('IVORY','1')")
+            iEsegui("INSERT INTO SetPointFidelity (Tipo,Valore) VALUES ('STAR','50')")
+        End If
+    End Sub
+
+    Private Sub iTabMercePeso()
+        iAggiungiColonneSeMancano("Movimenti", "Peso", "alter table Movimenti add column Peso VARCHAR(255)", "alter table Movimenti modify Quantita double(19,4)", "alter table Table20 modify CampoN1 double(19,4)", "alter table StatCli modify Qta double(19,4)")
+    End Sub
+
+    Private Sub iTabOrdinazioniconsegna()
+        iAggiungiColonneSeMancano("Ordinazioni", "Consegnata", "alter table Ordinazioni add column Consegnata int DEFAULT 0")
+    End Sub
+
+    Private Sub iTabMerceOrdinata()
+        iCreaTabellaSeManca("MerceOrdinata", "create table MerceOrdinata (ID INTEGER NOT NULL AUTO_INCREMENT primary key, IDOrdinazione int, IDPrenotazione int default 0, DataOrdinazione Date, DataConsegna Date, DataPrevista Date, IDMerce int, Qta int, Consegnata VARCHAR(2) default 'NO')")
+    End Sub
+
+    Private Sub iTabMerceOrdinata2()
+        iAggiungiColonneSeMancano("MerceOrdinata", "Descrizione", "alter table MerceOrdinata add column Descrizione VARCHAR(255)")
+    End Sub
+
+    Private Sub iTabMerceOrdinata3()
+        iAggiungiColonneSeMancano("MerceOrdinata", "IDCOrdinazione", "alter table MerceOrdinata add column IDCOrdinazione int")
+    End Sub
+
+    Private Sub iTabContOrdinIDMerce()
+        iAggiungiColonneSeMancano("ContenutoOrdinazione", "IDMerce", "alter table ContenutoOrdinazione add column IDMerce int DEFAULT 0", "alter table ContenutoOrdinazione add column Caricata int DEFAULT 0")
+    End Sub
+
+    Private Sub iTabMercePrenotata()
+        iCreaTabellaSeManca("MercePrenotata", "create table MercePrenotata (ID INTEGER NOT NULL AUTO_INCREMENT primary key, IDMerce int, IDMerceOrdinata int, IDCliente int, QtaPrenotata int, Consegnata VARCHAR(2) default 'NO', Acconto double(19,4))")
+    End Sub
+
+    Private Sub iTabMercePrenotata2()
+        iAggiungiColonneSeMancano("MercePrenotata", "Ritirata", "alter table MercePrenotata add column RitirataSINO VARCHAR(2) default 'NO'", "alter table MercePrenotata add column Ritirata date")
+    End Sub
+
+    Private Sub iTabStoricoListaVendite()
+        iCreaTabellaSeManca("StoricoListaVendite", "create table StoricoListaVendite (ID INTEGER NOT NULL AUTO_INCREMENT primary key, IDLista int, IDMerce int, Descrizione VARCHAR(255), Qta int, PrezzoUnitario double(19,4), CodiceInterno VARCHAR(255), CH TEXT, IVA TEXT, DataLista date)")
+    End Sub
+
+    Private Sub iTabOrdinazioniGiorniConsegna()
+        iAggiungiColonneSeMancano("Ordinazioni", "GiorniConsegna", "alter table Ordinazioni add column GiorniConsegna int DEFAULT 0")
+    End Sub
+
+    Private Sub iTabPrimaVolta()
+        iCreaTabellaSeManca("PrimaVolta", "create table PrimaVolta (ID INTEGER NOT NULL AUTO_INCREMENT primary key, IDver int, Testo VARCHAR(255), Fatto int)")
+    End Sub
+
+    ''' <summary>
+    ''' Counts the rows of Tabella on the MySQL server and, when that fails, runs Creazione. True
+    ''' when the table was created.
+    ''' </summary>
+    Private Function iCreaTabellaSeManca(ByVal Tabella As String, ByVal Creazione As String) As Boolean
+        Dim Conn As New MySqlConnection("Data Source=" & TextBoxiIndirizzo.Text & ";Database=" & TextBoxiDatabase.Text & ";User=" & TextBoxiUser.Text & ";Password=" & TextBoxiPassword.Text & ";Connect Timeout=30;")
+        Try
+            If Conn.State = ConnectionState.Closed Then
+                Conn.Open()
+            End If
+            Dim cmd As New MySqlCommand("SELECT count(*) FROM " & Tabella, Conn)
+            Dim reader As MySqlDataReader = cmd.ExecuteReader()
+            reader.Read()
+            Dim conta = reader(0)
+            reader.Close()
+            If Conn.State = ConnectionState.Open Then
+                Conn.Close()
+            End If
+            Return False
+        Catch ex As Exception
+            If Conn.State = ConnectionState.Closed Then
+                Conn.Open()
+            End If
+            Dim cmd As New MySqlCommand(Creazione, Conn)
+            Dim ris As MySqlDataAdapter = CType(cmd.ExecuteScalar, MySqlDataAdapter)
+            If Conn.State = ConnectionState.Open Then
+                Conn.Close()
+            End If
+            Return True
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' Probes Colonna in Tabella on the MySQL server and, when that fails, runs the Istruzioni in
+    ''' order (the ALTERs, then the UPDATE of the existing rows).
+    ''' </summary>
+    Private Sub iAggiungiColonneSeMancano(ByVal Tabella As String, ByVal Colonna As String, ByVal ParamArray Istruzioni() As String)
+        Dim Conn As New MySqlConnection("Data Source=" & TextBoxiIndirizzo.Text & ";Database=" & TextBoxiDatabase.Text & ";User=" & TextBoxiUser.Text & ";Password=" & TextBoxiPassword.Text & ";Connect Timeout=30;")
+        Try
+            If Conn.State = ConnectionState.Closed Then
+                Conn.Open()
+            End If
+            Dim cmd As New MySqlCommand("SELECT count(" & Colonna & ") FROM " & Tabella, Conn)
+            Dim reader As MySqlDataReader = cmd.ExecuteReader()
+            reader.Read()
+            Dim conta = reader(0)
+            reader.Close()
+            If Conn.State = ConnectionState.Open Then
+                Conn.Close()
+            End If
+        Catch ex As Exception
+            If Conn.State = ConnectionState.Closed Then
+                Conn.Open()
+            End If
+            For Each sql As String In Istruzioni
+                Dim cmd As New MySqlCommand(sql, Conn)
+                Dim ris As MySqlDataAdapter = CType(cmd.ExecuteScalar, MySqlDataAdapter)
+            Next
+            If Conn.State = ConnectionState.Open Then
+                Conn.Close()
+            End If
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Runs one statement on the MySQL server (the tables and rows that go with a created table).
+    ''' </summary>
+    Private Sub iEsegui(ByVal sql As String)
+        Dim Conn As New MySqlConnection("Data Source=" & TextBoxiIndirizzo.Text & ";Database=" & TextBoxiDatabase.Text & ";User=" & TextBoxiUser.Text & ";Password=" & TextBoxiPassword.Text & ";Connect Timeout=30;")
+        Conn.Open()
+        Dim cmd As New MySqlCommand(sql, Conn)
+        Dim ris As MySqlDataAdapter = CType(cmd.ExecuteScalar, MySqlDataAdapter)
+        Conn.Close()
+    End Sub
+#End Region
+
 End Class

@@ -181,6 +181,13 @@ Partial Public Class Principale
 
     End Sub
 
+    'Indirizzi dei servizi Sistema TS in uso (Test o Produzione, da My.Settings)
+    Public EndPointInvio As String = ""
+    Public EndPointPDF As String = ""
+    Public EndPointDettaglioErrori As String = ""
+    Public EndPointEsitoInvio As String = ""
+    Public EndPointDocumento As String = ""
+
     Private Sub SistemaTSEdnPoint()
 
         '*********************************************************************************************
@@ -188,18 +195,18 @@ Partial Public Class Principale
         '*    Aggiornato al 09/01/2017 alle ore 14:34                                                *
         '*                                                                                           *
         '*********************************************************************************************
-        If SituazioneSistemaTS = "Test" Then
-            EndPointInvio = EndPointTestInvio
-            EndPointPDF = EndPointTestPDF
-            EndPointDettaglioErrori = EndPointTestDettaglioErrori
-            EndPointEsitoInvio = EndPointTestEsitoInvio
-            EndPointDocumento = EndPointTestDocumento
+        If My.Settings.SituazioneSistemaTS = "Test" Then
+            EndPointInvio = My.Settings.EndPointTestInvio
+            EndPointPDF = My.Settings.EndPointTestPDF
+            EndPointDettaglioErrori = My.Settings.EndPointTestDettaglioErrori
+            EndPointEsitoInvio = My.Settings.EndPointTestEsitoInvio
+            EndPointDocumento = My.Settings.EndPointTestDocumento
         Else
-            EndPointInvio = EndPointProduzioneInvio
-            EndPointPDF = EndPointProduzionePDF
-            EndPointDettaglioErrori = EndPointProduzioneDettaglioErrori
-            EndPointEsitoInvio = EndPointProduzioneEsitoInvio
-            EndPointDocumento = EndPointProduzioneDocumento
+            EndPointInvio = My.Settings.EndPointProduzioneInvio
+            EndPointPDF = My.Settings.EndPointProduzionePDF
+            EndPointDettaglioErrori = My.Settings.EndPointProduzioneDettaglioErrori
+            EndPointEsitoInvio = My.Settings.EndPointProduzioneEsitoInvio
+            EndPointDocumento = My.Settings.EndPointProduzioneDocumento
         End If
 
     End Sub

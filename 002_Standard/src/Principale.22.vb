@@ -435,4 +435,94 @@ Errore:
     End Function
 
 
+
+    ''' <summary>
+    ''' Controlli eseguiti prima di aprire ogni funzione: database presente (ControlloDB) e
+    ''' sicurezza/licenza (controlloSecutityDEMO). Restituisce ReFunControlli: 0 = tutto regolare.
+    ''' Chi chiama rimette ReFunControlli a 0 dopo l'uso; un permesso negato da ControlloPermesso,
+    ''' chiamato prima, resta valido fino ad allora.
+    ''' </summary>
+    Function controlli() As Integer
+        ControlloDB()
+        If ReFunControlli = 0 Then controlloSecutityDEMO()
+        Return ReFunControlli
+    End Function
+
+    Private Sub controllodataPC()
+        On Error GoTo err_Renamed
+        If objConnection.State = ConnectionState.Closed Then
+            objConnection.Open()
+        End If
+        Dim Sql As String = "SELECT Data,ID FROM Operazioni ORDER BY Data DESC"
+        Dim Comand As New OleDbCommand(Sql, objConnection)
+        Dim reader As OleDbDataReader = Comand.ExecuteReader
+        reader.Read()
+        Dim Data As Date = reader(0)
+        Dim ID As Integer = reader(1)
+        reader.Close()
+        If Data > Date.Today Then
+            MsgBox("ATTENZIONE!!!" & vbCr & "La data impostata sul computer in uso potrebbe non essere corretta." & vbCr & Date.Today & vbCr & "Si prega di controllare al fine di evitare errori.", MsgBoxStyle.Exclamation)
+        End If
+        If objConnection.State = ConnectionState.Open Then
+            objConnection.Close()
+        End If
+err_Renamed:
+        If Err.Number Then
+            MsgBox("Unexpected error" & Str$(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf & _
+            "Contattare il Fornitore del Software per segnalare l'errore.")
+            System.IO.File.AppendAllText(Application.StartupPath & "\" & "Error.log", _
+            Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString _
+            & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number _
+            & " Line:" & Err.Erl() & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
+        Else
+            Exit Sub
+        End If
+    End Sub
+
+    Private Sub assegnaDatiHardware()
+        On Error GoTo Err_Renamed
+        Dim sSysInfo As String
+        Dim VolumeSerialNo As Integer
+        Dim count As Integer
+        Dim reader As OleDbDataReader
+        Dim Comand As OleDbCommand
+        Dim stringa As String
+        Dim sVolName As String = Space(255)
+        sSysInfo = Space(255)
+        Dim RetVal As Integer = GetVolumeInformation("C:\", sVolName, 255, VolumeSerialNo, 0, 0, sSysInfo, 255)
+        If objConnection.State = ConnectionState.Closed Then
+            objConnection.Open()
+        End If
+        stringa = "SELECT count(*) FROM DatiHardware"
+        Comand = New OleDbCommand(stringa, objConnection)
+        reader = Comand.ExecuteReader
+        reader.Read()
+        count = reader(0)
+        reader.Close()
+        If count = 0 Then
+            stringa = "INSERT INTO DatiHardware (ID,CodiceHD) VALUES (0,?)"
+            Dim Comand2 As New OleDbCommand(stringa, objConnection)
+            Comand2.Parameters.AddWithValue("?", CStr(VolumeSerialNo))
+            Dim adapter2 As OleDbDataAdapter = Comand2.ExecuteScalar
+        Else
+            stringa = "UPDATE DatiHardware SET CodiceHD=? WHERE ID = 0"
+            Dim Comand3 As New OleDbCommand(stringa, objConnection)
+            Comand3.Parameters.AddWithValue("?", CStr(VolumeSerialNo))
+            Dim adapter3 As OleDbDataAdapter = Comand3.ExecuteScalar
+        End If
+        If objConnection.State = ConnectionState.Open Then
+            objConnection.Close()
+        End If
+Err_Renamed:
+        If Err.Number Then
+            MsgBox("Unexpected error" & Str$(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf & _
+            "Contattare il Fornitore del Software per segnalare l'errore.")
+            System.IO.File.AppendAllText(Application.StartupPath & "\" & "Error.log", _
+            Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString _
+            & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number _
+            & " Line:" & Err.Erl() & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
+        Else
+            Exit Sub
+        End If
+    End Sub
 End Class

@@ -306,4 +306,37 @@ Partial Public Class Principale
 
 #End Region
 
+
+    ''' <summary>
+    ''' Libera il blocco delle fatture online del circuito (TABBloccoFatture.Blocco = 0).
+    ''' </summary>
+    Private Sub SbloccaFattureOnline()
+        Dim ConOnline As New MySqlConnection("Data Source=" & TextBoxDominioFatture.Text & ";Database=" & TextBoxDataBaseFatture.Text & ";User=" & TextBoxUserFatture.Text & ";Password=" & TextBoxPassFatture.Text & ";Connect Timeout=30;")
+        Try
+            If ConOnline.State = ConnectionState.Closed Then ConOnline.Open()
+            Dim SQLLv As String = "SELECT count(*) FROM `TABBloccoFatture` WHERE `Circuito`=@Circuito "
+            Dim CmdIdTot As New MySqlCommand(SQLLv, ConOnline)
+            CmdIdTot.Parameters.AddWithValue("@Circuito", TextBoxCircuitoFatture.Text)
+            Dim ReadIdTot As MySqlDataReader = CmdIdTot.ExecuteReader()
+            ReadIdTot.Read()
+            Dim esisteRiga As Integer = CInt(ReadIdTot(0))
+            ReadIdTot.Close()
+            If esisteRiga > 0 Then
+                SQLLv = "UPDATE TABBloccoFatture SET Blocco='0' WHERE Circuito=@Circuito"
+                Dim CmdSblocca As New MySqlCommand(SQLLv, ConOnline)
+                CmdSblocca.Parameters.AddWithValue("@Circuito", TextBoxCircuitoFatture.Text)
+                Dim ReadSblocca As MySqlDataAdapter = CmdSblocca.ExecuteScalar()
+            End If
+            If ConOnline.State = ConnectionState.Open Then ConOnline.Close()
+        Catch ex As Exception
+            MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
+            File.AppendAllText(Application.StartupPath & "\Error.log", Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
+        End Try
+    End Sub
+
+    Private Sub SincronizzaFatture()
+    End Sub
+
+    Private Sub EliminaFattureSincronizzate()
+    End Sub
 End Class

@@ -247,6 +247,21 @@ Partial Public Class Principale
         End If
     End Function
 
+    ''' <summary>
+    ''' Controllo di permessi e di integrità funzionale, eseguito prima di controlli(). Il permesso
+    ''' (TextBoxPermesso, aggiornato dal controllo online) può essere stato revocato per tutte le
+    ''' postazioni (SbloccoPermessi "NO") o per le sole versioni demo ("SOLODEMO"); l'integrità
+    ''' funzionale è quella del modulo "Totale". Se manca uno dei due, ReFunControlli passa a 1 e il
+    ''' controlli() che segue non dà il consenso.
+    ''' </summary>
+    Private Sub ControlloPermesso()
+        If TextBoxPermesso.Text = "0" And (SbloccoPermessi = "NO" Or (SbloccoPermessi = "SOLODEMO" And ProgrammaDEMO = "SI")) Then
+            MsgBox("Permesso di utilizzo non valido." & vbCr & "Contattare il fornitore al numero : " & numtel, MsgBoxStyle.Critical)
+            ReFunControlli = 1
+        ElseIf ControlloIntegrità("Totale", "") = False Then
+            ReFunControlli = 1
+        End If
+    End Sub
     Private Sub SpostamentiToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SpostamentiToolStripMenuItem.Click
         Audio("Click")
         If controlli() = 0 Then

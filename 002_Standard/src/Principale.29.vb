@@ -724,4 +724,22 @@ Partial Public Class Principale
         End Try
     End Function
 
+
+    Private Sub downloadSMS1()
+        Dim serverUri As String
+        serverUri = "http://www.updates.example/public/Software/Sms_Pub.exe"
+        TCP00.DownloadFile(serverUri, Application.StartupPath & "\" & "Sms_Pub.exe")
+    End Sub
+
+    Private Sub downloadSMS2()
+        Dim serverUri As String
+        serverUri = "http://www.updates.example/public/Software/Sms_Pub.exe.config"
+        TCP00.DownloadFile(serverUri, Application.StartupPath & "\" & "Sms_Pub.exe.config")
+    End Sub
+
+    Private Sub downloadSMS3()
+        Dim serverUri As String
+        serverUri = "http://www.updates.example/public/Software/Dati_SMS.mdb"
+        TCP00.DownloadFile(serverUri, Application.StartupPath & "\" & "Dati_SMS.mdb")
+    End Sub
 End Class

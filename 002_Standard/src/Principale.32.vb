@@ -426,4 +426,14 @@ Partial Public Class Principale
         AggiornamentoSoftware()
     End Sub
 
+
+    ''' <summary>
+    ''' Aggiornamento richiesto dal menu: dopo la conferma avvia LorviTia (AutoAGG), che scarica la
+    ''' nuova versione; il programma si chiude.
+    ''' </summary>
+    Private Sub AggiornamentoSoftware()
+        If MsgBox("Il software verrà chiuso per essere aggiornato." & vbCrLf & "Procedere con l'aggiornamento?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
+            AutoAGG()
+        End If
+    End Sub
 End Class

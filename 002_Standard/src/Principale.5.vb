@@ -688,4 +688,341 @@ Partial Public Class Principale
         TabProveLAC()
     End Sub
 #End Region
+#Region "AGGIORNAMENTI DI ARCHIVIO 2"
+
+    ''' <summary>
+    ''' Adds the Pagata flag ('SI'/'NO', read by PartitaDoppia) to Fatture, FattureR and
+    ''' RicevuteFiscali. Each table is probed on its own.
+    ''' </summary>
+    Private Sub TabFatturePagata()
+        AggiungiColonneSeMancano("Fatture", "Pagata", New String() {"Pagata text(255) DEFAULT 'NO'"}, "UPDATE Fatture SET Pagata='NO'")
+        AggiungiColonneSeMancano("FattureR", "Pagata", New String() {"Pagata text(255) DEFAULT 'NO'"}, "UPDATE FattureR SET Pagata='NO'")
+        AggiungiColonneSeMancano("RicevuteFiscali", "Pagata", New String() {"Pagata text(255) DEFAULT 'NO'"}, "UPDATE RicevuteFiscali SET Pagata='NO'")
+    End Sub
+
+    ''' <summary>
+    ''' Creates ContiPD, the accounts of the double-entry book (PartitaDoppia reads it by position:
+    ''' ID, Descrizione, Piva, CODFISC, IBAN, TIPOLOGIA, IDRag, IDSRag).
+    ''' </summary>
+    Private Sub TabContiPD()
+        CreaTabellaSeManca("ContiPD", "create table ContiPD (ID COUNTER primary key, Descrizione text(255), Piva text(255), CODFISC text(255), IBAN text(255), TIPOLOGIA text(255), IDRag int, IDSRag int)")
+    End Sub
+
+    ''' <summary>
+    ''' Creates RagContiPD, the account groups (ID, Descrizione).
+    ''' </summary>
+    Private Sub TabRagContiPD()
+        CreaTabellaSeManca("RagContiPD", "create table RagContiPD (ID COUNTER primary key, Descrizione text(255))")
+    End Sub
+
+    ''' <summary>
+    ''' Creates SottoRagContiPD, the account subgroups (ID, Descrizione).
+    ''' </summary>
+    Private Sub TabSottoRagContiPD()
+        CreaTabellaSeManca("SottoRagContiPD", "create table SottoRagContiPD (ID COUNTER primary key, Descrizione text(255))")
+    End Sub
+
+    ''' <summary>
+    ''' Creates Protocollo, the register of the documents taken in and sent out.
+    ''' </summary>
+    Private Sub TabProtocollo()
+        CreaTabellaSeManca("Protocollo", "create table Protocollo (ID COUNTER primary key, Numero int, Anno int, Data Date, Tipologia text(255), Mittente text(255), Destinatario text(255), Oggetto text(255), Note memo)")
+    End Sub
+
+    ''' <summary>
+    ''' Creates ListiniSconto, the discount percentage on the price lists of each supplier.
+    ''' </summary>
+    Private Sub TabListiniSconto()
+        CreaTabellaSeManca("ListiniSconto", "create table ListiniSconto (ID COUNTER primary key, IDFornitore int, Percentuale double)")
+    End Sub
+
+    ''' <summary>
+    ''' Creates Novità, which remembers the news already shown (Codice, Visualizzato 0/1).
+    ''' </summary>
+    Private Sub TabNovità()
+        CreaTabellaSeManca("Novità", "create table Novità (ID COUNTER primary key, Codice text(255), Visualizzato int)")
+    End Sub
+
+    ''' <summary>
+    ''' Adds ModPag (payment method) to StoricoListaVendite; existing sales were cash.
+    ''' </summary>
+    Private Sub TabStoricoListaVenditeModPag()
+        AggiungiColonneSeMancano("StoricoListaVendite", "ModPag", New String() {"ModPag text(255)"}, "UPDATE StoricoListaVendite SET ModPag='Contanti'")
+    End Sub
+
+    ''' <summary>
+    ''' Adds the receipt number and the customer to StoricoListaVendite.
+    ''' </summary>
+    Private Sub TabStoricoListaVenditeScontrini()
+        AggiungiColonneSeMancano("StoricoListaVendite", "NumScontrino", New String() {"NumScontrino text(255)", "IDCliente int"}, "UPDATE StoricoListaVendite SET NumScontrino='', IDCliente=0")
+    End Sub
+
+    ''' <summary>
+    ''' Adds the health card code (TesseraSanitaria) to StoricoListaVendite.
+    ''' </summary>
+    Private Sub TabStoricoListaVenditeTesseraSanitaria()
+        AggiungiColonneSeMancano("StoricoListaVendite", "TesseraSanitaria", New String() {"TesseraSanitaria text(255)"}, "UPDATE StoricoListaVendite SET TesseraSanitaria=''")
+    End Sub
+
+    ''' <summary>
+    ''' Adds the Sistema TS expense type (TipoSpesa, e.g. AD) of each sold item to
+    ''' StoricoListaVendite; existing sales are medical devices (AD).
+    ''' </summary>
+    Private Sub TabFattureRicevuteTipoSpesa()
+        AggiungiColonneSeMancano("StoricoListaVendite", "TipoSpesa", New String() {"TipoSpesa text(255)"}, "UPDATE StoricoListaVendite SET TipoSpesa='AD'")
+    End Sub
+
+    ''' <summary>
+    ''' Adds Telefono, Provincia and Comune to DatiFatture and to IntestazioneFattura, before the
+    ''' REA columns that AggiornaDB002 adds after them.
+    ''' </summary>
+    Private Sub TabDatiFattureTelefono_PR()
+        AggiungiColonneSeMancano("DatiFatture", "Telefono", New String() {"Telefono text(255)", "Provincia text(255)", "Comune text(255)"}, "UPDATE DatiFatture SET Telefono='', Provincia='', Comune=''")
+        AggiungiColonneSeMancano("IntestazioneFattura", "Telefono", New String() {"Telefono text(255)", "Provincia text(255)", "Comune text(255)"}, "UPDATE IntestazioneFattura SET Telefono='', Provincia='', Comune=''")
+    End Sub
+
+    ''' <summary>
+    ''' Creates SistemaTSdati (the owner's Sistema TS credentials) and SistemaTSOpzioni (the expense
+    ''' types offered, read by position 1-12), with its single row: the options screen only
+    ''' updates it.
+    ''' </summary>
+    Private Sub TabSistemaTSdati()
+        CreaTabellaSeManca("SistemaTSdati", "create table SistemaTSdati (ID COUNTER primary key, CodiceFiscale text(255), PartitaIVA text(255), CodiceRegione text(255), CodiceASL text(255), CodiceSSA text(255), SistemaTSusername text(255), SistemaTSpassword text(255), PinCode text(255))")
+        If CreaTabellaSeManca("SistemaTSOpzioni", "create table SistemaTSOpzioni (ID COUNTER primary key, OptTK int, OptFC int, OptFV int, OptSV int, OptSP int, OptAD int, OptAS int, OptSR int, OptCT int, OptPI int, OptIC int, OptAA int)") Then
+            Dim ConnessioneIMP As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & TextBox5.Text & ";Persist Security Info=False")
+            ConnessioneIMP.Open()
+            Dim CMImp As New OleDb.OleDbCommand("INSERT INTO SistemaTSOpzioni (OptTK,OptFC,OptFV,OptSV,OptSP,OptAD,OptAS,OptSR,OptCT,OptPI,OptIC,OptAA) VALUES (0,0,0,0,0,1,0,0,0,0,0,0)", ConnessioneIMP)
+            CMImp.ExecuteScalar()
+            ConnessioneIMP.Close()
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Creates the tables of the Sistema TS sendings: SistemaTSGestione (one row per operation),
+    ''' SistemaTSEsito (the answers), SistemaTSRimborso (refunds) and StoricoListaVenditeVariazione
+    ''' (the items of a changed receipt).
+    ''' </summary>
+    Private Sub TabSistemaTSGestione()
+        CreaTabellaSeManca("SistemaTSGestione", "create table SistemaTSGestione (ID COUNTER primary key, TipoDiOperazione text(255), DataOperazione Date, CodiceFiscale text(255), TipoDocumento text(255), IDDocumento int, PagAnticipato text(255), IDEsito int, DataPagamento Date)")
+        CreaTabellaSeManca("SistemaTSEsito", "create table SistemaTSEsito (ID COUNTER primary key, Protocollo text(255), Descrizione memo, DataEsito Date, CodiceEsito text(255), CodiceErrore text(255), FileAllegato text(255), CodER memo, DesER memo)")
+        CreaTabellaSeManca("SistemaTSRimborso", "create table SistemaTSRimborso (ID COUNTER primary key, IDDocInvio int, IDDocRimborso int, TipoDocRimborso text(255), DataRimborso Date, NumCassaRimborso text(255), NumDocRimborso text(255), Piva text(255))")
+        CreaTabellaSeManca("StoricoListaVenditeVariazione", "create table StoricoListaVenditeVariazione (ID COUNTER primary key, IDOperazione int, IDMerce int, Descrizione text(255), Qta int, PrezzoUnitario double, CodiceInterno text(255), CH text, IVA text, DataLista date, ModPag text(255), NumScontrino text(255), IDCliente int, TesseraSanitaria text(255), TipoSpesa text(255), NumeroCassa text(255))")
+    End Sub
+
+    ''' <summary>
+    ''' Adds the CE mark flag (SI/NO, read at 19) to Merce.
+    ''' </summary>
+    Private Sub TabMerceMarchioCE()
+        AggiungiColonneSeMancano("Merce", "MarchioCE", New String() {"MarchioCE text(255) DEFAULT 'NO'"}, "UPDATE Merce SET MarchioCE='NO'")
+    End Sub
+
+    ''' <summary>
+    ''' Creates SistemaTSXMLEsportato, where the documents already sent as XML are marked.
+    ''' </summary>
+    Private Sub TABInvioDaXML()
+        CreaTabellaSeManca("SistemaTSXMLEsportato", "create table SistemaTSXMLEsportato (ID COUNTER primary key, TipoDocumento text(255), IDDocumento int)")
+    End Sub
+
+    ''' <summary>
+    ''' Like TABPazzaglia: the Storico table of the RCH Touch Me register.
+    ''' </summary>
+    Private Sub TABRCHTouchMe()
+        CreaTabellaSeManca("StoricoTempRCHTouchMe", "create table StoricoTempRCHTouchMe (ID COUNTER primary key, CodiceFiscale text(255), NumeroDocumento text(255), NumeroDispositivo text(255), DataEmissione Date, TotaleLMN Double, Inviato Int, DataOperazione Date, Protocollo Text(255), CodEsito text(255))")
+    End Sub
+
+    ''' <summary>
+    ''' Like TABPazzaglia: the Storico table of the Smarty EPM register.
+    ''' </summary>
+    Private Sub TABSmartyEPM()
+        CreaTabellaSeManca("StoricoTempSmartyEPM", "create table StoricoTempSmartyEPM (ID COUNTER primary key, CodiceFiscale text(255), NumeroDocumento text(255), NumeroDispositivo text(255), DataEmissione Date, TotaleLMN Double, Inviato Int, DataOperazione Date, Protocollo Text(255), CodEsito text(255))")
+    End Sub
+
+    ''' <summary>
+    ''' Like TABPazzaglia: the Storico table of the Big II Touch register.
+    ''' </summary>
+    Private Sub TABBigIITouch()
+        CreaTabellaSeManca("StoricoTempBigIITouch", "create table StoricoTempBigIITouch (ID COUNTER primary key, CodiceFiscale text(255), NumeroDocumento text(255), NumeroDispositivo text(255), DataEmissione Date, TotaleLMN Double, Inviato Int, DataOperazione Date, Protocollo Text(255), CodEsito text(255))")
+    End Sub
+
+    ''' <summary>
+    ''' The cash register options: OpzioniCassa holds the default register (CaricaCassa reads the
+    ''' last row, the save only updates it, so one empty row is written), SistemaTSCassa the device
+    ''' numbers, and StoricoListaVendite gets the register number of each sale.
+    ''' </summary>
+    Private Sub TABOpzioniCassa()
+        If CreaTabellaSeManca("OpzioniCassa", "create table OpzioniCassa (ID COUNTER primary key, NomeCassa text(255))") Then
+            Dim ConnessioneIMP As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & TextBox5.Text & ";Persist Security Info=False")
+            ConnessioneIMP.Open()
+            Dim CMImp As New OleDb.OleDbCommand("INSERT INTO OpzioniCassa (NomeCassa) VALUES ('')", ConnessioneIMP)
+            CMImp.ExecuteScalar()
+            ConnessioneIMP.Close()
+        End If
+        CreaTabellaSeManca("SistemaTSCassa", "create table SistemaTSCassa (ID COUNTER primary key, NumeroCassa text(255))")
+        AggiungiColonneSeMancano("StoricoListaVendite", "NumCassa", New String() {"NumCassa text(255)"}, "UPDATE StoricoListaVendite SET NumCassa=''")
+    End Sub
+
+    ''' <summary>
+    ''' Creates the tables of the eye doctor's patient record (SchedaPaziente), in the column order
+    ''' the record reads them by position, and the stamp row ID=0 that the print settings update.
+    ''' </summary>
+    Private Sub TabOculista()
+        Dim Curva As String = ""
+        For Each Occhio As String In New String() {"OD", "OS"}
+            For Each Tipo As String In New String() {"V", "T"}
+                For Ora As Integer = 0 To 23
+                    Curva &= ", [" & Ora.ToString("00") & Tipo & "_" & Occhio & "] text(255)"
+                Next
+            Next
+        Next
+        Dim Refrazione As String = ""
+        For Each Occhio As String In New String() {"OD", "OS"}
+            Refrazione &= ", Ref_Visus_Naturale_" & Occhio & " text(255)"
+            For Each Campo As String In New String() {"Visus", "Sfera", "Cilindro", "Asse"}
+                For Each Distanza As String In New String() {"L", "M", "V", "LAC"}
+                    Refrazione &= ", Ref_" & Campo & "_" & Distanza & "_" & Occhio & " text(255)"
+                Next
+            Next
+        Next
+        For Each Prefisso As String In New String() {"LIU", "LP"}
+            For Each Occhio As String In New String() {"OD", "OS"}
+                For Each Campo As String In New String() {"Visus", "Sfera", "Cilindro", "Asse"}
+                    If Prefisso = "LP" And Campo = "Visus" Then Continue For
+                    For Each Distanza As String In New String() {"L", "M", "V"}
+                        Refrazione &= ", " & Prefisso & "_" & Campo & "_" & Distanza & "_" & Occhio & " text(255)"
+                    Next
+                Next
+            Next
+        Next
+        For Each Occhio As String In New String() {"OD", "OS"}
+            For Each Campo As String In New String() {"Sfera", "Cilindro", "Asse"}
+                Refrazione &= ", AUT_" & Campo & "_Miosi_" & Occhio & " text(255), AUT_" & Campo & "_Cicloplegia_" & Occhio & " text(255)"
+            Next
+        Next
+        Refrazione &= ", CHE_K1_OD text(255), CHE_K2_OD text(255), CHE_K1_OS text(255), CHE_K2_OS text(255), Nota1 memo, DP text(255)"
+        Dim Obiettivo As String = ""
+        For Each Occhio As String In New String() {"OD", "OS"}
+            For Each Campo As String In New String() {"Annesi", "Congiuntiva", "Cornea", "Camera_anteriore", "Iride", "Pupilla", "Cristallino", "Fundus", "Tono"}
+                Obiettivo &= ", " & Campo & "_" & Occhio & " memo"
+            Next
+        Next
+        Dim Patologie As String = ""
+        For Each Occhio As String In New String() {"OD", "OS"}
+            For Each Campo As String In New String() {"Annesi", "Congiuntiva", "Cornea", "Camera_Anteriore", "Iride", "Pupilla", "Cristallino", "Fundus", "Gonioscopia", "Test_Hess_Lancaster", "OCT", "Campo_Visivo", "Topografia"}
+                Patologie &= ", Campo_" & Campo & "_" & Occhio & "_CK text(255), Testo_" & Campo & "_" & Occhio & " memo"
+            Next
+        Next
+        For Each Campo As String In New String() {"Cover_Test", "Motilità_Oculo_Estrinseca", "Punto_Prossimo_Convergenza", "Lang_II", "Test_ishihara", "Conclusioni", "Prescrizioni"}
+            Patologie &= ", Campo_" & Campo & "_CK text(255), Testo_" & Campo & " memo"
+        Next
+        Patologie &= ", Descrizione text(255), Campo_Cover_Test2_CK text(255), Testo_Cover_Test2 memo"
+
+        Dim Tabelle As New List(Of String())
+        Tabelle.Add(New String() {"OC_Anamnesi", "(ID COUNTER primary key, IDCliente int, Familiare memo, Remota memo, Prossima memo, Allergie memo, Farmaci memo)"})
+        Tabelle.Add(New String() {"OC_Refrazione", "(ID COUNTER primary key, IDCliente int, Data Date" & Refrazione & ")"})
+        Tabelle.Add(New String() {"OC_Esame_Obiettivo", "(ID COUNTER primary key, IDCliente int, IDRefrazione int, Data Date" & Obiettivo & ", Nota1 memo)"})
+        Tabelle.Add(New String() {"OC_Curva_tonometrica", "(ID COUNTER primary key, IDCliente int, Data Date" & Curva & ")"})
+        For Each Nome As String In New String() {"OC_Pachimetria", "OC_Gonioscopia", "OC_Test_Hess_Lancaster", "OC_OCT", "OC_Campo_Visivo", "OC_Topografia"}
+            Tabelle.Add(New String() {Nome, "(ID COUNTER primary key, IDCliente int, Data Date, Valore_OD memo, Valore_OS memo)"})
+        Next
+        For Each Nome As String In New String() {"OC_Cover_Test", "OC_Cover_Test2", "OC_Motilità_Oculo_Estrinseca", "OC_Punto_Prossimo_Convergenza", "OC_Lang_II", "OC_Test_Ishihara", "OC_Note_Ortottica"}
+            Tabelle.Add(New String() {Nome, "(ID COUNTER primary key, IDCliente int, Data Date, Valore memo)"})
+        Next
+        Tabelle.Add(New String() {"OC_Ortottica", "(ID COUNTER primary key, IDCliente int, Data Date, CoverTestLontano memo, CoverTestVicino memo, Motilità_oculo_estrinseca memo, Punto_prossimo_convergenza memo, LangII memo, Test_ishihara memo, Note_ortottica memo)"})
+        Tabelle.Add(New String() {"OC_Prescrizione", "(ID COUNTER primary key, IDCliente int, Data Date, IDRefrazione int, IDEsameObiettivo int, Conclusioni memo, Prescrizione_farmaci_check text(255), Prescrizione_farmaci memo)"})
+        Tabelle.Add(New String() {"OC_PreCompilati", "(ID COUNTER primary key, Campo text(255), Testo memo)"})
+        Tabelle.Add(New String() {"OC_Patologie", "(ID COUNTER primary key" & Patologie & ")"})
+        Tabelle.Add(New String() {"OC_Opzioni", "(ID COUNTER primary key, Descrizione text(255), Valore1 int, Valore2 int, Valore3 text(255), Valore4 text(255))"})
+        Tabelle.Add(New String() {"OC_Allegati", "(ID COUNTER primary key, IDCliente int, Data Date, Descrizione text(255), Allegato image)"})
+        Tabelle.Add(New String() {"OC_Timbro", "(ID int primary key, Timbro_CK text(255), Testo memo, Timbro_CK2 text(255), Testo2 memo, Timbro_CK3 text(255), Testo3 memo, Timbro_CK4 text(255), Testo4 memo)"})
+
+        For Each Tabella As String() In Tabelle
+            If CreaTabellaSeManca(Tabella(0), "create table " & Tabella(0) & " " & Tabella(1)) And Tabella(0) = "OC_Timbro" Then
+                Dim ConnessioneIMP As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & TextBox5.Text & ";Persist Security Info=False")
+                ConnessioneIMP.Open()
+                Dim CMImp As New OleDb.OleDbCommand("INSERT INTO OC_Timbro (ID,Timbro_CK,Testo,Timbro_CK2,Testo2,Timbro_CK3,Testo3,Timbro_CK4,Testo4) VALUES (0,'N','','N','','N','','N','')", ConnessioneIMP)
+                CMImp.ExecuteScalar()
+                ConnessioneIMP.Close()
+            End If
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' The probe-and-create step of the subs above: counts the rows of Tabella and, when that
+    ''' fails, runs Creazione. True when the table was created.
+    ''' </summary>
+    Private Function CreaTabellaSeManca(ByVal Tabella As String, ByVal Creazione As String) As Boolean
+        Dim ConnessioneIMP As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & TextBox5.Text & ";Persist Security Info=False")
+        Dim StringaSql As String
+        Dim dReader As OleDb.OleDbDataReader
+        Dim CMImp As System.Data.OleDb.OleDbCommand
+        Dim DaImp As System.Data.OleDb.OleDbDataAdapter
+        Dim Impresa As Object
+        Try
+            If ConnessioneIMP.State = ConnectionState.Closed Then
+                ConnessioneIMP.Open()
+            End If
+            StringaSql = "SELECT count(*) FROM " & Tabella
+            CMImp = New OleDb.OleDbCommand(StringaSql, ConnessioneIMP)
+            dReader = CMImp.ExecuteReader
+            dReader.Read()
+            Impresa = dReader(0)
+            dReader.Close()
+            If ConnessioneIMP.State = ConnectionState.Open Then
+                ConnessioneIMP.Close()
+            End If
+            Return False
+        Catch ex As Exception
+            If ConnessioneIMP.State = ConnectionState.Closed Then
+                ConnessioneIMP.Open()
+            End If
+            CMImp = New OleDb.OleDbCommand(Creazione, ConnessioneIMP)
+            DaImp = CMImp.ExecuteScalar
+            If ConnessioneIMP.State = ConnectionState.Open Then
+                ConnessioneIMP.Close()
+            End If
+            Return True
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' The probe-and-add step of the subs above: probes Colonna in Tabella and, when that fails,
+    ''' adds the Colonne in this order and gives the existing rows their value with Aggiorna.
+    ''' </summary>
+    Private Sub AggiungiColonneSeMancano(ByVal Tabella As String, ByVal Colonna As String, ByVal Colonne() As String, ByVal Aggiorna As String)
+        Dim ConnessioneProgressivo As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & TextBox5.Text & ";Persist Security Info=False")
+        Dim comando As OleDbCommand
+        Dim dataadapter As OleDbDataAdapter
+        Dim StringaSql As String
+        Dim dReader As OleDbDataReader
+        Try
+            If ConnessioneProgressivo.State = ConnectionState.Closed Then
+                ConnessioneProgressivo.Open()
+            End If
+            StringaSql = "SELECT count(" & Colonna & ") FROM " & Tabella
+            comando = New OleDbCommand(StringaSql, ConnessioneProgressivo)
+            dReader = comando.ExecuteReader()
+            dReader.Read()
+            Dim Elaborazione = dReader(0)
+            dReader.Close()
+            If ConnessioneProgressivo.State = ConnectionState.Open Then
+                ConnessioneProgressivo.Close()
+            End If
+        Catch ex As Exception
+            If ConnessioneProgressivo.State = ConnectionState.Closed Then
+                ConnessioneProgressivo.Open()
+            End If
+            For Each Definizione As String In Colonne
+                StringaSql = "alter table " & Tabella & " add column " & Definizione
+                comando = New OleDbCommand(StringaSql, ConnessioneProgressivo)
+                dataadapter = comando.ExecuteScalar
+            Next
+            comando = New OleDbCommand(Aggiorna, ConnessioneProgressivo)
+            comando.ExecuteScalar()
+            If ConnessioneProgressivo.State = ConnectionState.Open Then
+                ConnessioneProgressivo.Close()
+            End If
+        End Try
+    End Sub
+#End Region
+
 End Class

@@ -352,4 +352,7 @@ Partial Public Class ProveLAC
         AggiornaNumeroSchedaCliente()
     End Sub
 
+
+    Private Sub AggiornaNumeroSchedaCliente()
+    End Sub
 End Class

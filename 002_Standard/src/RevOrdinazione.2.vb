@@ -24,6 +24,10 @@ Partial Public Class RevOrdinazione
     Private CLIENTE() As Integer
     Dim NumeroRighe As Integer
     Dim NumPagine As Integer
+    Dim NumPagParziale As Integer = 1
+    Dim STARTC As Integer
+    Dim ENDC As Integer
+    Dim RIGHEfatte As Integer
     Private Sub riempicomboclienti()
         On Error GoTo errHand
         ComboBox8.Items.Clear()

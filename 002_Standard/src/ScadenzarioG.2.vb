@@ -4,6 +4,7 @@ Partial Public Class ScadenzarioG
     Inherits System.Windows.Forms.Form
 
     Private objConnection As OleDb.OleDbConnection
+    Private IDappuntamento As Integer
     ''' <summary>
     ''' Customer IDs, indexed by ComboBox5.SelectedIndex. The order must match the combo items.
     ''' </summary>
@@ -344,4 +345,18 @@ Partial Public Class ScadenzarioG
     End Sub
 
 
+
+    Function NumeroClienti()
+        Dim nClienti As Integer = 0
+        If objConnection.State = ConnectionState.Closed Then objConnection.Open()
+        Dim dsql As New OleDbCommand("SELECT Count(*) FROM Anagrafica", objConnection)
+        Dim RS As OleDbDataReader = dsql.ExecuteReader
+        RS.Read()
+        nClienti = RS.Item(0)
+        RS.Close()
+        Return nClienti
+    End Function
+
+    Private Sub aggiornacondizionivendita()
+    End Sub
 End Class

@@ -542,4 +542,7 @@ errore:
         End If
     End Sub
 
+
+    Private Sub riempiSOLUZIONEdamerce()
+    End Sub
 End Class

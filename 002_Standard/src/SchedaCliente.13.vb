@@ -571,4 +571,13 @@ Partial Public Class SchedaCliente
         ' If the table is empty or the read fails, val keeps its default and 0 is returned.
         Return val
     End Function
+
+    Private Sub caricalenteDX()
+    End Sub
+
+    Private Sub caricalenteSX()
+    End Sub
+
+    Private Sub caricadatilenti()
+    End Sub
 End Class

@@ -232,4 +232,10 @@ Partial Public Class SchedaCliente
 
     End Sub
 
+
+    Public Sub AggiornaTabellaDXVisita()
+    End Sub
+
+    Public Sub AggiornaTabellaSXVisita()
+    End Sub
 End Class

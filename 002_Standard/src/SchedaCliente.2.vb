@@ -149,7 +149,7 @@ Partial Public Class SchedaCliente
         riempilentine()
 
 
-        riepiliquidi()
+        riepiliquido()
 
 
         riempivisita()

@@ -595,4 +595,7 @@ Partial Public Class SchedaCliente
 
 
 
+
+    Private Sub riempiocchiali()
+    End Sub
 End Class

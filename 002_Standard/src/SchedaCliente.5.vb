@@ -435,4 +435,16 @@ Partial Public Class SchedaCliente
     End Sub
 
 
+
+    Private Sub salvanuovavisita()
+    End Sub
+
+    Private Sub salvamodifichevisita()
+    End Sub
+
+    Private Sub tabellaDXCarico()
+    End Sub
+
+    Private Sub tabellaSXCarico()
+    End Sub
 End Class

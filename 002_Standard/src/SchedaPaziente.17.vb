@@ -450,8 +450,8 @@ Partial Public Class SchedaPaziente
         dataRead.Read()
 
         DateTimePickerPachimetria.Value = dataRead(2)
-        TextBoxPachimetria_OD.Text = dataRead(5)
-        TextBoxPachimetria_OS.Text = dataRead(5)
+        TextBoxPachimetria_OD.Text = dataRead(3)
+        TextBoxPachimetria_OS.Text = dataRead(4)
         'chiude la connessione
         If objConnection.State = ConnectionState.Open Then objConnection.Close()
     End Sub

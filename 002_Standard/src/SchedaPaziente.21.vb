@@ -616,4 +616,7 @@ Partial Public Class SchedaPaziente
 #End Region
 
 
+
+    Private Sub Applica(ByVal IDPatologia As String)
+    End Sub
 End Class

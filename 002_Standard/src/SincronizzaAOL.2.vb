@@ -252,4 +252,10 @@ Partial Public Class SincronizzaAOL
         sincronizzaTabellaOnLine("TessereFidelity")
     End Sub
 
+
+    Private Sub sincronizzaAnagraficaOnLine(ByVal NomeTabella As String)
+    End Sub
+
+    Private Sub sincronizzaOcchialiOnLine(ByVal NomeTabella As String)
+    End Sub
 End Class

@@ -119,4 +119,175 @@ Partial Public Class SistemaTSGestione
         TestoXML = TestoXML & "</precompilata>"
         TextBox27.Text = TestoXML
     End Sub
+
+    Private Sub VisualScontrino()
+        Dim f As Double = 0
+        Dim Spazi As String = ""
+        Dim Spazi1 As String = ""
+        Dim Carattere As String = ""
+        Dim NumMaxCaratteri As Integer = 22
+        Dim Differenza As Integer = 0
+        Dim sPariDispari As Integer = 0
+        TextBox10.Text = ""
+        Spazi1 = Chr(13) & Chr(10)
+        Differenza = RagSociale.Length
+        sPariDispari = CInt(NumMaxCaratteri - (Differenza / 2))
+
+        Dim i1, i2, i3 As Integer
+        For i1 = 0 To sPariDispari - 1
+            Spazi1 = Spazi1 & " "
+        Next i1
+        Spazi1 = Spazi1 & RagSociale & Chr(13) & Chr(10)
+
+        Differenza = ((Indirizzo & " N°" & Nciv).Length)
+        sPariDispari = CInt(NumMaxCaratteri - (Differenza / 2))
+        For i1 = 0 To sPariDispari - 1
+            Spazi1 = Spazi1 & " "
+        Next i1
+        Spazi1 = Spazi1 & Indirizzo & " N°" & Nciv & Chr(13) & Chr(10)
+
+        Differenza = (CAP & " " & Comune & " " & Provincia).Length
+        sPariDispari = CInt(NumMaxCaratteri - (Differenza / 2))
+        For i2 = 0 To sPariDispari - 1
+            Spazi1 = Spazi1 & " "
+        Next i2
+        Spazi1 = Spazi1 & CAP & " " & Comune & " " & Provincia & Chr(13) & Chr(10)
+
+        Differenza = ("P.IVA " & PivaP).Length
+        sPariDispari = CInt(NumMaxCaratteri - (Differenza / 2))
+        For i3 = 0 To sPariDispari - 1
+            Spazi1 = Spazi1 & " "
+        Next i3
+        Spazi1 = Spazi1 & "P.IVA " & PivaP & Chr(13) & Chr(10)
+
+        Differenza = ("C.F. " & CodFiscP).Length
+        sPariDispari = CInt(NumMaxCaratteri - (Differenza / 2))
+        For i3 = 0 To sPariDispari - 1
+            Spazi1 = Spazi1 & " "
+        Next i3
+        Spazi1 = Spazi1 & "C.F. " & CodFiscP & Chr(13) & Chr(10)
+
+        Differenza = ("Telefono " & Telefono).Length
+        sPariDispari = CInt(NumMaxCaratteri - (Differenza / 2))
+        For i3 = 0 To sPariDispari - 1
+            Spazi1 = Spazi1 & " "
+        Next i3
+        Spazi1 = Spazi1 & "Telefono " & Telefono & Chr(13) & Chr(10)
+
+        Differenza = ("Reg. Min. San. ITCA-" & RegMinSanITCA).Length
+        sPariDispari = CInt(NumMaxCaratteri - (Differenza / 2))
+        For i3 = 0 To sPariDispari - 1
+            Spazi1 = Spazi1 & " "
+        Next i3
+        Spazi1 = Spazi1 & "Reg. Min. San. ITCA-" & RegMinSanITCA & Chr(13) & Chr(10)
+
+        Spazi1 = Spazi1 & Chr(13) & Chr(10)
+
+        Spazi1 = Spazi1 & "-------------------------------------------" & Chr(13) & Chr(10)
+        Spazi1 = Spazi1 & "          C. F. " & TextBox20.Text & Chr(13) & Chr(10)
+        Spazi1 = Spazi1 & "-------------------------------------------" & Chr(13) & Chr(10)
+        Spazi1 = Spazi1 & Chr(13) & Chr(10)
+        Spazi1 = Spazi1 & "                                       EURO" & Chr(13) & Chr(10)
+
+        Dim i4 As Integer
+        For i4 = 0 To DataGridView2.RowCount - 1
+            Select Case DataGridView2.Item(2, i4).Value.ToString.Length
+                Case 4
+                    Carattere = "  "
+                Case 3
+                    Carattere = "   "
+                Case 2
+                    Carattere = "    "
+                Case 1
+                    Carattere = "     "
+            End Select
+            Spazi1 = Spazi1 & " Q.tà " & DataGridView2.Item(2, i4).Value & Carattere & " Tipo Spesa (" & DataGridView2.Item(4, i4).Value & ")" & Chr(13) & Chr(10)
+            Select Case DataGridView2.Item(3, i4).Value.ToString.Length
+                Case 7
+                    Carattere = ""
+                Case 6
+                    Carattere = " "
+                Case 5
+                    Carattere = "  "
+                Case 4
+                    Carattere = "   "
+            End Select
+            Spazi1 = Spazi1 & " " & DataGridView2.Item(1, i4).Value & " €" & Carattere & DataGridView2.Item(3, i4).Value & Chr(13) & Chr(10)
+            f = f + (DataGridView2.Item(2, i4).Value * DataGridView2.Item(3, i4).Value)
+        Next i4
+
+        Spazi1 = Spazi1 & "-------------------------------------------" & Chr(13) & Chr(10)
+
+        Select Case My.Forms.Principale.ControlloDecimali(f).ToString.Length
+            Case 7
+                Carattere = ""
+            Case 6
+                Carattere = " "
+            Case 5
+                Carattere = "  "
+            Case 4
+                Carattere = "   "
+        End Select
+
+        Spazi1 = Spazi1 & " Totale                            €" & Carattere & My.Forms.Principale.ControlloDecimali(Math.Round(f, 2)) & Chr(13) & Chr(10)
+
+
+        Spazi1 = Spazi1 & Chr(13) & Chr(10) & Chr(13) & Chr(10) & " Data " & (DateTimePicker1.Value.ToString).Substring(0, 10) & Chr(13) & Chr(10) & Chr(13) & Chr(10)
+
+        If TextBox21.Text <> "1" Then
+            Spazi1 = Spazi1 & " Scontrino n° " & TextBox23.Text & Chr(13) & Chr(10)
+            Spazi1 = Spazi1 & " Cassa : " & TextBox21.Text & Chr(13) & Chr(10)
+            Spazi1 = Spazi1 & Chr(13) & Chr(10)
+            Spazi1 = Spazi1 & "           Grazie e arrivederci"
+        Else
+            Spazi1 = Spazi1 & " Fattura n° " & TextBox23.Text & Chr(13) & Chr(10)
+        End If
+
+        TextBox10.Text = Spazi1
+    End Sub
+
+    Public Function Crittografa(ByVal testo As String) As String
+        Try
+            Dim CertFileName As String
+            Dim objX509 As System.Security.Cryptography.X509Certificates.X509Certificate2
+            CertFileName = Application.StartupPath & "\SanitelCF.cer"
+            objX509 = New System.Security.Cryptography.X509Certificates.X509Certificate2(CertFileName)
+
+            Dim crypt As String
+            Dim Pubkey As System.Security.Cryptography.RSACryptoServiceProvider
+            Dim SecretUTF As Byte()
+            Dim SecretCrypted As Byte()
+            Pubkey = objX509.PublicKey.Key
+            SecretUTF = System.Text.Encoding.ASCII.GetBytes(testo)
+            SecretCrypted = Pubkey.Encrypt(SecretUTF, False)
+            crypt = Convert.ToBase64String(SecretCrypted)
+            Return crypt
+        Catch ex As Exception
+            Return ""
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' Svuota i campi del documento selezionato prima di caricarne un altro.
+    ''' </summary>
+    Private Sub ResetSelezione()
+        TextBox2.Text = "" : TextBox3.Text = "" : TextBox5.Text = "" : TextBox6.Text = "" : TextBox8.Text = ""
+        TextBox15.Text = "" : TextBox16.Text = "" : TextBox17.Text = "" : TextBox18.Text = ""
+        TextBox20.Text = "" : TextBox21.Text = "" : TextBox23.Text = ""
+        TextBox28.Text = "" : TextBox29.Text = "" : TextBox30.Text = "" : TextBox31.Text = "" : TextBox32.Text = "" : TextBox33.Text = ""
+        CheckBox9.Checked = False
+        DataGridView2.Rows.Clear()
+    End Sub
+
+    Private Sub RiempiLista()
+    End Sub
+
+    Private Sub FixLista()
+    End Sub
+
+    Private Sub SelezionaDaLista()
+    End Sub
+
+    Private Sub RiempiListaDettaglioDocumentoVariazione()
+    End Sub
 End Class

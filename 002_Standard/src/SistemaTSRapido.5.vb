@@ -404,4 +404,9 @@ Partial Public Class SistemaTSRapido
 
     End Function
 
+
+
+    Private Function Validation_CallBack(ByVal sender As Object, ByVal certificate As System.Security.Cryptography.X509Certificates.X509Certificate, ByVal chain As System.Security.Cryptography.X509Certificates.X509Chain, ByVal sslPolicyErrors As System.Net.Security.SslPolicyErrors) As Boolean
+        Return sslPolicyErrors = System.Net.Security.SslPolicyErrors.None
+    End Function
 End Class

@@ -656,4 +656,55 @@ Partial Public Class SistemaTSRegistratoreCassa
 
     End Sub
 
+
+    Private Sub TravasaInDatabaseNettuna700(ByVal percorsofile As String)
+
+        Dim DataCTT As Date
+        Dim NumeroFiscale As Integer
+        Dim ValDA As String = ""
+        Dim PartitaIvaCTT As String
+        Dim ValDB As Integer
+        Dim ValDC As String = ""
+        Dim ValDD As Date
+        PartitaIvaCTT = ""
+        ValDB = 0
+        NumeroFiscale = FreeFile()
+        FileOpen(NumeroFiscale, percorsofile, OpenMode.Input)
+        If (objConnection.State = ConnectionState.Closed) Then
+            objConnection.Open()
+        End If
+
+        Do Until EOF(NumeroFiscale)
+
+            Dim LineaDelFile As String = LineInput(NumeroFiscale).ToString
+            Dim array_temp As String() = LineaDelFile.Split(";"c)
+
+            If array_temp.GetLength(0) > 6 AndAlso IsNumeric(array_temp(1)) And IsNumeric(array_temp(0)) And IsNumeric(array_temp(6)) Then
+
+
+                ValDA = array_temp(0).ToString.Substring(array_temp(0).Length - 3, 3)
+                ValDC = array_temp(1).Replace(".", ",")
+                PartitaIvaCTT = array_temp(3)
+                DataCTT = array_temp(4)
+                ValDD = array_temp(5)
+                ValDB = array_temp(6)
+
+                Dim scrive As String = "INSERT INTO Nettuna700Temp (Dispositivo,Prezzo,CodiceFiscale,Data,Ora,NumeroScontrino) VALUES (?,?,?,?,?,?)"
+                Dim comando As New OleDb.OleDbCommand(scrive, objConnection)
+                comando.Parameters.AddWithValue("?", ValDA)
+                comando.Parameters.AddWithValue("?", ValDC)
+                comando.Parameters.AddWithValue("?", PartitaIvaCTT)
+                comando.Parameters.AddWithValue("?", DataCTT.Date)
+                comando.Parameters.AddWithValue("?", ValDD)
+                comando.Parameters.AddWithValue("?", ValDB)
+                Dim dataadapter As OleDb.OleDbDataAdapter = comando.ExecuteScalar()
+            End If
+        Loop
+
+        If (objConnection.State = ConnectionState.Open) Then
+            objConnection.Close()
+        End If
+        FileClose(NumeroFiscale)
+
+    End Sub
 End Class

@@ -883,4 +883,26 @@ Partial Public Class SistemaTSRegistratoreCassa
             MsgBox("Elenco vuoto!", vbExclamation)
         End If
     End Sub
+
+    Private Sub AggiungiSuffissoATuttoElenco()
+        Dim strsql As String = ""
+        If objConnection.State = ConnectionState.Closed Then
+            objConnection.Open()
+        End If
+        Dim myadapter3 As OleDbDataAdapter
+        For i As Integer = 0 To DataGridView6.RowCount - 1
+            If DataGridView6.Item(6, i).Value = "Da Inoltrare" Then
+                strsql = "UPDATE " & TabCassa & " SET NumeroDocumento=? WHERE ID=?"
+                Dim command3 As New OleDbCommand(strsql, objConnection)
+                command3.Parameters.AddWithValue("?", DataGridView6.Item(3, i).Value & TextBox82.Text)
+                command3.Parameters.AddWithValue("?", DataGridView6.Item(0, i).Value)
+                myadapter3 = command3.ExecuteScalar
+            End If
+        Next
+        If objConnection.State = ConnectionState.Open Then
+            objConnection.Close()
+        End If
+        MsgBox("Operazione Terminata!", vbInformation)
+        RiempiListaDaTABCassa()
+    End Sub
 End Class

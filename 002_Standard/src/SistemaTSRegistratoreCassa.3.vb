@@ -432,4 +432,55 @@ Partial Public Class SistemaTSRegistratoreCassa
             MsgBox("Operazione Terminata.", MsgBoxStyle.Information)
         End If
     End Sub
+
+    Private Sub CaricaFileIxvero(ByVal percorsofile As String)
+    End Sub
+
+    Private Sub CaricaFileDaBigIITouch(ByVal percorsofile As String)
+    End Sub
+
+    Private Sub CaricaFileDaNettuna700daSD(ByVal percorsofile As String)
+    End Sub
+
+    Private Sub CaricaFileDaNettuna700(ByVal percorsofile As String)
+    End Sub
+
+    Private Sub CaricaFileDaNettuna300TXT(ByVal percorsofile As String)
+    End Sub
+
+    Private Sub CaricaFileDaWINCORNIXDORFLINK(ByVal percorsofile As String)
+    End Sub
+
+    Private Sub CaricaFileDaNettuna250(ByVal percorsofile As String)
+    End Sub
+
+    Private Sub CaricaFileDaNettuna3000(ByVal percorsofile As String)
+    End Sub
+
+    Private Sub CaricaFileDaChicago3i(ByVal percorsofile As String)
+    End Sub
+
+    Private Sub CaricaFileDaNettunaJet(ByVal percorsofile As String)
+    End Sub
+
+    Private Sub CaricaFileDaNettuna600(ByVal percorsofile As String)
+    End Sub
+
+    Private Sub CaricaFileDaNettuna600TXT(ByVal percorsofile As String)
+    End Sub
+
+    Private Sub CaricaFileDaNettuna7000(ByVal percorsofile As String)
+    End Sub
+
+    Private Sub CaricaFileDaCorisTechzero5(ByVal percorsofile As String)
+    End Sub
+
+    Private Sub CaricaFileDaNettuna7000p(ByVal percorsofile As String)
+    End Sub
+
+    Private Sub CaricaFileDaNettuna7000pTXT(ByVal percorsofile As String)
+    End Sub
+
+    Private Sub CaricaFileDaSARENAXTX(ByVal percorsofile As String)
+    End Sub
 End Class

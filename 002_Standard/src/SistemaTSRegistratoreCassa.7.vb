@@ -504,4 +504,17 @@ Partial Public Class SistemaTSRegistratoreCassa
 
     End Sub
 
+
+
+    Private Function CertificateValidationCallBackSTS(ByVal sender As Object, ByVal certificate As System.Security.Cryptography.X509Certificates.X509Certificate, ByVal chain As System.Security.Cryptography.X509Certificates.X509Chain, ByVal sslPolicyErrors As System.Net.Security.SslPolicyErrors) As Boolean
+        Return sslPolicyErrors = System.Net.Security.SslPolicyErrors.None
+    End Function
+
+    Private Function CertificateValidationTelematicoSS730(ByVal sender As Object, ByVal certificate As System.Security.Cryptography.X509Certificates.X509Certificate, ByVal chain As System.Security.Cryptography.X509Certificates.X509Chain, ByVal sslPolicyErrors As System.Net.Security.SslPolicyErrors) As Boolean
+        Return sslPolicyErrors = System.Net.Security.SslPolicyErrors.None
+    End Function
+
+    Private Function CertificateValidationTelematicoSS730Invio(ByVal sender As Object, ByVal certificate As System.Security.Cryptography.X509Certificates.X509Certificate, ByVal chain As System.Security.Cryptography.X509Certificates.X509Chain, ByVal sslPolicyErrors As System.Net.Security.SslPolicyErrors) As Boolean
+        Return sslPolicyErrors = System.Net.Security.SslPolicyErrors.None
+    End Function
 End Class

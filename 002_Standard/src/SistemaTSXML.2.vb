@@ -4,6 +4,7 @@ Partial Public Class SistemaTSXML
     Inherits System.Windows.Forms.Form
 
     Dim objConnection As OleDb.OleDbConnection
+    Dim InviaDaXML As String = ""
 
     Dim UsernameP, PasswordP, PinCodeP As String, CodRegione, CodASL, CodSSA, CodFiscP, PivaP As String
     Dim RagSociale, Indirizzo, Nciv, CAP, Comune, Provincia, Telefono, RegMinSanITCA As String, Operazione As String
@@ -540,4 +541,7 @@ Fine:
 
     End Sub
 
+
+    Private Sub RichiediDPFXML(ByVal FileXML As String)
+    End Sub
 End Class

@@ -641,4 +641,37 @@ Errore:
     End Sub
 
 
+
+    ''' <summary>
+    ''' Modulo ROL attivo (ModuloROL = 1) quando Table19 ha la riga ROL di questa installazione.
+    ''' </summary>
+    Private Sub ControllaROL()
+        Dim frammento2 As String
+        Dim sql As Object
+        On Error Resume Next
+        If objConnection.State = ConnectionState.Closed Then
+            objConnection.Open()
+        End If
+        sql = "SELECT Sblocco FROM DatiSoftware WHERE ID=0"
+        Dim cmdROLB As New OleDbCommand(CStr(sql), objConnection)
+        Dim readerROLB As OleDbDataReader = cmdROLB.ExecuteReader()
+        readerROLB.Read()
+        frammento2 = CStr(readerROLB.Item(0))
+        readerROLB.Close()
+        sql = "SELECT Count(*) FROM Table19 WHERE (CODICE='ROL' AND CampoA2='B') and Note2=?"
+        Dim cmdROL As New OleDbCommand(CStr(sql), objConnection)
+        cmdROL.Parameters.AddWithValue("?", frammento2 & "MMS")
+        Dim readerROL As OleDbDataReader = cmdROL.ExecuteReader()
+        readerROL.Read()
+        Dim conta22 As Integer = CInt(readerROL.Item(0))
+        readerROL.Close()
+        If objConnection.State = ConnectionState.Open Then
+            objConnection.Close()
+        End If
+        If conta22 = 1 Then
+            ModuloROL = 1
+        Else
+            ModuloROL = 0
+        End If
+    End Sub
 End Class

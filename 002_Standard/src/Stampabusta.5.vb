@@ -517,4 +517,7 @@ Partial Public Class Stampabusta
         Exit Sub
 
     End Sub
+
+    Private Sub modifica()
+    End Sub
 End Class

@@ -4,6 +4,7 @@ Partial Public Class TessereFidelity
     Inherits System.Windows.Forms.Form
 
     Dim objConnection As OleDbConnection
+    Dim NUMEROCARTA As String
 
 #Region "Inizializza"
     Private Sub riempiTESSERE()

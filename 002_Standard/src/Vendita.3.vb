@@ -457,4 +457,158 @@ Partial Public Class Vendita
 
         If objConnection.State = ConnectionState.Open Then objConnection.Close()
     End Sub
+
+    ''' <summary>
+    ''' Nessun prodotto trovato: svuota i dati del prodotto lasciando i codici digitati.
+    ''' </summary>
+    Private Sub canc2()
+        TextBox17.Text = ""
+        TextBox3.Text = ""
+        TextBox4.Text = ""
+        TextBox5.Text = ""
+        TextBox6.Text = ""
+        TextBox7.Text = ""
+        TextBox8.Text = ""
+        TextBox9.Text = ""
+        TextBox10.Text = ""
+        TextBox11.Text = ""
+        TextBox12.Text = ""
+        TextBox15.Text = ""
+        TextBox19.Text = ""
+        TextBox26.Text = ""
+        ComboBox4.SelectedItem = "  "
+    End Sub
+
+    Private Sub ControllaROL()
+        Dim frammento2 As String
+        Dim sql As Object
+        On Error Resume Next
+        If objConnection.State = ConnectionState.Closed Then
+            objConnection.Open()
+        End If
+        sql = "SELECT Sblocco FROM DatiSoftware WHERE ID=0"
+        Dim cmdROLB As New OleDb.OleDbCommand(CStr(sql), objConnection)
+        Dim readerROLB As OleDb.OleDbDataReader = cmdROLB.ExecuteReader()
+        readerROLB.Read()
+        frammento2 = CStr(readerROLB.Item(0))
+        readerROLB.Close()
+        sql = "SELECT Count(*) FROM Table19 WHERE (CODICE='ROL' AND CampoA2='B') and Note2=?"
+        Dim cmdROL As New OleDb.OleDbCommand(CStr(sql), objConnection)
+        cmdROL.Parameters.AddWithValue("?", frammento2 & "MMS")
+        Dim readerROL As OleDb.OleDbDataReader = cmdROL.ExecuteReader()
+        readerROL.Read()
+        Dim conta22 As Integer = CInt(readerROL.Item(0))
+        readerROL.Close()
+        If objConnection.State = ConnectionState.Open Then
+            objConnection.Close()
+        End If
+        If conta22 = 1 Then
+            ModuloROL = 1
+        Else
+            ModuloROL = 0
+        End If
+    End Sub
+
+    Private Sub controllo2_0()
+        If objConnection.State = ConnectionState.Closed Then objConnection.Open()
+        Dim Comando As OleDb.OleDbCommand
+        Dim Dr As OleDb.OleDbDataReader
+        Dim EsisteTabella As Object
+        Dim Stringa = "SELECT count(*) FROM Table19 WHERE CODICE='2.0'"
+        Comando = New OleDb.OleDbCommand(Stringa, objConnection)
+        Dr = Comando.ExecuteReader()
+        Dr.Read()
+        EsisteTabella = Dr(0)
+        Dr.Close()
+        If EsisteTabella = 1 Then controlloDUE_ZERO = 1 Else controlloDUE_ZERO = 0
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
+    End Sub
+
+    ''' <summary>
+    ''' Intestazioni dei sei campi liberi della merce (Table04, ID 1), come in zScaricoMerce.
+    ''' </summary>
+    Private Sub AssegnaDatiMerce()
+        If objConnection.State = ConnectionState.Closed Then objConnection.Open()
+        Dim cmd As New OleDb.OleDbCommand("SELECT count(*) FROM Table04 WHERE ID=1", objConnection)
+        Dim Reader As OleDb.OleDbDataReader = cmd.ExecuteReader
+        Reader.Read()
+        Dim row As Integer = Reader(0)
+        Reader.Close()
+        If row > 0 Then
+            Dim cmd2 As New OleDb.OleDbCommand("SELECT * FROM Table04 WHERE ID=1", objConnection)
+            Dim Reader2 As OleDb.OleDbDataReader = cmd2.ExecuteReader
+            Reader2.Read()
+            Label5.Text = Reader2(2).ToString.Trim(" "c)
+            If Label5.Text = "" Then Label5.Text = "Dato 01"
+            Label6.Text = Reader2(3).ToString.Trim(" "c)
+            If Label6.Text = "" Then Label6.Text = "Dato 02"
+            Label7.Text = Reader2(4).ToString.Trim(" "c)
+            If Label7.Text = "" Then Label7.Text = "Dato 03"
+            Label10.Text = Reader2(5).ToString.Trim(" "c)
+            If Label10.Text = "" Then Label10.Text = "Dato 04"
+            Label11.Text = Reader2(6).ToString.Trim(" "c)
+            If Label11.Text = "" Then Label11.Text = "Dato 05"
+            Label12.Text = Reader2(7).ToString.Trim(" "c)
+            If Label12.Text = "" Then Label12.Text = "Dato 06"
+            Reader2.Close()
+        Else
+            Label5.Text = "Dato 01"
+            Label6.Text = "Dato 02"
+            Label7.Text = "Dato 03"
+            Label10.Text = "Dato 04"
+            Label11.Text = "Dato 05"
+            Label12.Text = "Dato 06"
+        End If
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
+    End Sub
+
+    ''' <summary>
+    ''' Clienti in ComboBox3, nell'ordine usato da RiempiDaCV; CLIENTE(i) è l'ID del cliente i.
+    ''' </summary>
+    Private Sub caricaClienti()
+        ComboBox3.Items.Clear()
+        If objConnection.State = ConnectionState.Closed Then objConnection.Open()
+        Dim cmd As New OleDb.OleDbCommand("SELECT count(*) FROM Anagrafica", objConnection)
+        Dim dr As OleDb.OleDbDataReader = cmd.ExecuteReader()
+        dr.Read()
+        Dim quanti As Integer = CInt(dr(0))
+        dr.Close()
+        ReDim CLIENTE(quanti)
+        If quanti > 0 Then
+            Dim cmd1 As New OleDb.OleDbCommand("SELECT ID,RagioneSociale,Cognome,Nome FROM Anagrafica ORDER BY RagioneSociale, Cognome, Nome", objConnection)
+            Dim dr1 As OleDb.OleDbDataReader = cmd1.ExecuteReader
+            For m As Integer = 0 To quanti - 1
+                dr1.Read()
+                If dr1(1).ToString <> "" Then
+                    ComboBox3.Items.Add(dr1(1) & " (" & dr1(2) & " " & dr1(3) & ")")
+                Else
+                    ComboBox3.Items.Add(dr1(2) & " " & dr1(3))
+                End If
+                CLIENTE(m) = CInt(dr1(0))
+            Next m
+            dr1.Close()
+        End If
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
+    End Sub
+
+    Private Sub caricaDIPENDENTI()
+    End Sub
+
+    ''' <summary>
+    ''' Codici interni della merce in ComboBox5 (la scelta compila TextBox2).
+    ''' </summary>
+    Private Sub riempicombocodici()
+        ComboBox5.Items.Clear()
+        If objConnection.State = ConnectionState.Closed Then objConnection.Open()
+        Dim cmd As New OleDb.OleDbCommand("SELECT DISTINCT CODINT FROM Merce WHERE CODINT<>'' ORDER BY CODINT", objConnection)
+        Dim dr As OleDb.OleDbDataReader = cmd.ExecuteReader()
+        While dr.Read()
+            ComboBox5.Items.Add(dr(0).ToString)
+        End While
+        dr.Close()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
+    End Sub
+
+    Private Sub Vendi()
+    End Sub
 End Class

@@ -6,6 +6,8 @@ Partial Public Class Vendita
     ''' Anagrafica IDs in ComboBox3 order, looked up by SelectedIndex.
     ''' </summary>
     Dim CLIENTE() As Integer
+    Dim ModuloROL As Integer = 0
+    Dim controlloDUE_ZERO As Integer = 0
     Friend WithEvents ComboBox2 As System.Windows.Forms.ComboBox
     Friend WithEvents RadioButton3 As System.Windows.Forms.RadioButton
     Friend WithEvents RadioButton4 As System.Windows.Forms.RadioButton

@@ -25,6 +25,10 @@ Partial Public Class VisualDDT
     Dim objConnection As OleDb.OleDbConnection
     Dim CLIENTE() As Integer
     Dim NumeroRighe, NumPagine As Integer
+    Dim NumPagParziale As Integer = 1
+    Dim STARTC As Integer
+    Dim ENDC As Integer
+    Dim RIGHEfatte As Integer
 
     Private Sub riempicomboclienti()
         On Error GoTo L0

@@ -11,6 +11,12 @@ Partial Public Class VisualFatturaR
     Dim NumeroRighe As Integer
     Dim STARTC As Integer, ENDC As Integer
     Dim NumPagine As Integer, RIGHEfatte As Integer, RigaI As Integer
+    Dim NumPagParziale As Integer = 1
+    Dim GIORNO As Integer
+    Dim FIVA1 As Integer
+    Dim FIVA2 As Integer
+    Dim FIVA3 As Integer
+    Dim FIVA4 As Integer
     Dim RigheAssegnatePerPagina As Integer
 
     Friend WithEvents PrintDocument1 As System.Drawing.Printing.PrintDocument

@@ -6,6 +6,10 @@ Partial Public Class VisualPreventivo
 
     Private NumeroRighe As Int32
     Private NumPagine As Int32
+    Private NumPagParziale As Int32 = 1
+    Private STARTC As Int32
+    Private ENDC As Int32
+    Private RIGHEfatte As Int32
 
     Friend WithEvents RadioButton2 As System.Windows.Forms.RadioButton
     Friend WithEvents RadioButton1 As System.Windows.Forms.RadioButton

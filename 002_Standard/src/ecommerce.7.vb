@@ -377,4 +377,10 @@ FINE:
         StatoInternet = Desc
     End Sub
 
+
+    Private Sub sincronizza(ByVal CodBar As String, ByVal Quantita As Object, ByVal NomeOnline As String, ByVal QtaOnline As Object)
+    End Sub
+
+    Private Sub sincronizzacarico(ByVal CodBar As String, ByVal Quantita As Object, ByVal NomeOnline As String, ByVal QtaOnline As Object)
+    End Sub
 End Class

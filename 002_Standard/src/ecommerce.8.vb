@@ -402,4 +402,51 @@ Partial Public Class ecommerce
         AggiornaTutto()
     End Sub
 
+
+    ''' <summary>
+    ''' Categorie prodotto del negozio online (escluso il nodo radice "Categorie") nelle liste
+    ''' nome/ID della scheda, dell'online e del filtro.
+    ''' </summary>
+    Private Sub RiempiCategorieOnline()
+        ComboBoxCategoriaNome1.Items.Clear() : ComboBoxCategoriaID1.Items.Clear()
+        ComboBoxCategoriaNome2.Items.Clear() : ComboBoxCategoriaID2.Items.Clear()
+        ComboBoxCatFiltroNome.Items.Clear() : ComboBoxCatFiltroID.Items.Clear()
+        Dim objConnection2 As New MySql.Data.MySqlClient.MySqlConnection("Data Source=" & TextBoxDBHost.Text & ";Database=" & TextBoxDBName.Text & ";User=" & TextBoxDBUser.Text & ";Password=" & TextBoxDBPass.Text & ";Connect Timeout=5;")
+        Try
+            If objConnection2.State = ConnectionState.Closed Then objConnection2.Open()
+            Dim strSQL As String = "SELECT category_id,category_name FROM " & TextBoxIkaShopTab.Text & "hikashop_category WHERE category_type='product' AND category_name<>'Categorie' ORDER BY category_name"
+            Dim cmd As New MySql.Data.MySqlClient.MySqlCommand(strSQL, objConnection2)
+            Dim dr As MySql.Data.MySqlClient.MySqlDataReader = cmd.ExecuteReader()
+            While dr.Read()
+                ComboBoxCategoriaNome1.Items.Add(dr(1).ToString) : ComboBoxCategoriaID1.Items.Add(dr(0).ToString)
+                ComboBoxCategoriaNome2.Items.Add(dr(1).ToString) : ComboBoxCategoriaID2.Items.Add(dr(0).ToString)
+                ComboBoxCatFiltroNome.Items.Add(dr(1).ToString) : ComboBoxCatFiltroID.Items.Add(dr(0).ToString)
+            End While
+            dr.Close()
+        Catch ex As Exception
+            MsgBox("Impossibile leggere le categorie del negozio online.", MsgBoxStyle.Exclamation)
+        End Try
+        If objConnection2.State = ConnectionState.Open Then objConnection2.Close()
+    End Sub
+
+    ''' <summary>
+    ''' Produttori del negozio online (categorie "manufacturer", escluso il nodo "Brands") nel filtro.
+    ''' </summary>
+    Private Sub RiempiFornitoriOnline()
+        ComboBoxForFiltroNome.Items.Clear() : ComboBoxForFiltroID.Items.Clear()
+        Dim objConnection2 As New MySql.Data.MySqlClient.MySqlConnection("Data Source=" & TextBoxDBHost.Text & ";Database=" & TextBoxDBName.Text & ";User=" & TextBoxDBUser.Text & ";Password=" & TextBoxDBPass.Text & ";Connect Timeout=5;")
+        Try
+            If objConnection2.State = ConnectionState.Closed Then objConnection2.Open()
+            Dim strSQL As String = "SELECT category_id,category_name FROM " & TextBoxIkaShopTab.Text & "hikashop_category WHERE category_type='manufacturer' AND category_name<>'Brands' ORDER BY category_name"
+            Dim cmd As New MySql.Data.MySqlClient.MySqlCommand(strSQL, objConnection2)
+            Dim dr As MySql.Data.MySqlClient.MySqlDataReader = cmd.ExecuteReader()
+            While dr.Read()
+                ComboBoxForFiltroNome.Items.Add(dr(1).ToString) : ComboBoxForFiltroID.Items.Add(dr(0).ToString)
+            End While
+            dr.Close()
+        Catch ex As Exception
+            MsgBox("Impossibile leggere i produttori del negozio online.", MsgBoxStyle.Exclamation)
+        End Try
+        If objConnection2.State = ConnectionState.Open Then objConnection2.Close()
+    End Sub
 End Class

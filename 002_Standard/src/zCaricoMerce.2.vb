@@ -419,6 +419,7 @@ Label1:
             Dim readerA As MySqlDataReader = cmdA.ExecuteReader()
             ' Exactly conta2 rows are read, so FornitoriID(FFx) lines up with the combo index of
             ' the same supplier.
+            ReDim FornitoriID(conta2 - 1)
             For FFx As Integer = 0 To conta2 - 1 Step 1
                 readerA.Read()
 

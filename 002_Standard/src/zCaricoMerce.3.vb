@@ -10,6 +10,11 @@ Partial Public Class zCaricoMerce
     Dim IDRete As String
     Dim MAGAZZINO() As Integer
     Dim ModuloROL As Integer
+    Dim objConnection2 As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Application.StartupPath & "\Upgrade.mdb" & ";Persist Security Info=False")
+    Dim objConnectionbis As New MySqlConnection("Data Source=" & Principale.TextBoxiIndirizzo.Text & ";Database=" & Principale.TextBoxiDatabase.Text & ";User=" & Principale.TextBoxiUser.Text & ";Password=" & Principale.TextBoxiPassword.Text & ";Connect Timeout=30;")
+    Dim LUNGHEZZA As Integer = 13
+    Dim chiudi As Integer = 0
+    Dim FornitoriID() As Integer
     Private Declare Function InternetGetConnectedState Lib "wininet.dll" (ByRef Description As Integer, ByVal ReservedValue As Integer) As Boolean
 
 #Region "MOVIMENTO"
@@ -518,4 +523,45 @@ Err_gestione:
         End If
     End Sub
 
+
+    ''' <summary>
+    ''' Abilita il carico (Button1) con una quantità positiva, un magazzino scelto e un codice a
+    ''' barre completo o un codice interno. A differenza dello scarico la giacenza non limita.
+    ''' </summary>
+    Private Sub provabottone()
+        Dim R1 As Object = TextBox13.Text
+        If TextBox13.Text = "" Then R1 = "0"
+        If Int(R1) > 0 And ComboBox1.Enabled = True And ComboBox1.Text <> "" And
+           (TextBox1.Text.Length = LUNGHEZZA Or TextBox1.Text.Length = 12 Or TextBox2.Text <> "") Then
+            Button1.Enabled = True
+        Else
+            Button1.Enabled = False
+        End If
+    End Sub
+
+    Private Sub attivasecondostep()
+        DateTimePicker1.Enabled = True
+    End Sub
+
+    Private Sub disattivasecondostep()
+        DateTimePicker1.Enabled = False
+    End Sub
+
+    ''' <summary>
+    ''' Come canc, ma lascia i codici digitati (TextBox1, TextBox2): svuota solo i dati del prodotto.
+    ''' </summary>
+    Private Sub canc2()
+        TextBox3.Text = ""
+        TextBox4.Text = "0,00"
+        TextBox5.Text = ""
+        TextBox6.Text = ""
+        TextBox7.Text = ""
+        TextBox8.Text = ""
+        TextBox9.Text = "0,00"
+        TextBox10.Text = ""
+        TextBox11.Text = ""
+        TextBox12.Text = ""
+        TextBox26.Text = ""
+        ComboBox4.Text = ""
+    End Sub
 End Class

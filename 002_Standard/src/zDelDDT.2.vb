@@ -5,6 +5,10 @@ Partial Public Class zDelDDT
 
     Dim objConnectionbis As MySqlConnection
     Dim NumeroRighe, NumPagine As Integer
+    Dim NumPagParziale As Integer = 1
+    Dim STARTC As Integer
+    Dim ENDC As Integer
+    Dim RIGHEfatte As Integer
 
     Friend WithEvents Label29 As System.Windows.Forms.Label
     Friend WithEvents RadioButton2 As System.Windows.Forms.RadioButton

@@ -10,6 +10,7 @@ Partial Public Class zDelFattura
     Dim STARTC As Integer
     Dim ENDC As Integer
     Dim NumPagine As Integer
+    Dim NumPagParziale As Integer = 1
     Dim RIGHEfatte As Integer
     Dim RigaI As Integer
     Dim RigheAssegnatePerPagina As Integer

@@ -6,6 +6,11 @@ Partial Public Class zDelPreventivo
     Friend WithEvents PrintDocument1 As System.Drawing.Printing.PrintDocument
 
     Dim NumeroRighe, NumPagine As Integer
+    Dim CLIENTE() As Integer
+    Dim NumPagParziale As Integer = 1
+    Dim STARTC As Integer
+    Dim ENDC As Integer
+    Dim RIGHEfatte As Integer
 
 
     Private Sub Button7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button7.Click

@@ -12,6 +12,7 @@ Partial Public Class zDelPreventivo
     ''' runs without error.
     ''' </summary>
     Dim objConnection As MySql.Data.MySqlClient.MySqlConnection
+    Dim objConnectionbis As New MySql.Data.MySqlClient.MySqlConnection("Data Source=" & Principale.TextBoxiIndirizzo.Text & ";Database=" & Principale.TextBoxiDatabase.Text & ";User=" & Principale.TextBoxiUser.Text & ";Password=" & Principale.TextBoxiPassword.Text & ";Connect Timeout=30;")
     ''' <summary>
     ''' Stays Nothing until a line with VAT "0" is added. Nothing compares equal to 0, so the
     ''' exemption fields can still hide before that.

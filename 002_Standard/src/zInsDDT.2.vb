@@ -6,7 +6,12 @@ Partial Public Class zInsDDT
 #Region "Variabili"
 
     Dim NumeroRighe As Integer
+    Dim Immediata As Integer = 0
     Dim NumPagine As Integer
+    Dim NumPagParziale As Integer = 1
+    Dim STARTC As Integer
+    Dim ENDC As Integer
+    Dim RIGHEfatte As Integer
 
 #End Region
 

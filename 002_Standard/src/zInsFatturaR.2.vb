@@ -329,4 +329,7 @@ Err:
         End If
     End Sub
 
+
+    Private Sub numerofattura()
+    End Sub
 End Class

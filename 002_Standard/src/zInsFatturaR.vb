@@ -175,4 +175,19 @@ Partial Public Class zInsFatturaR
         MyBase.Dispose(disposing)
     End Sub
 
+
+    Function NumeroClienti()
+        Dim objCmd As MySqlCommand
+        Dim Datareader As MySqlDataReader
+        Dim Am As Integer = 0
+        If objConnection.State = ConnectionState.Closed Then
+            objConnection.Open()
+        End If
+        objCmd = New MySqlCommand("SELECT Count(*) FROM Fornitori", objConnection)
+        Datareader = objCmd.ExecuteReader
+        Datareader.Read()
+        Am = Datareader.Item(0)
+        Datareader.Close()
+        Return Am
+    End Function
 End Class

@@ -7,6 +7,10 @@ Partial Public Class zInsOrdinazione
     Private CLIENTE() As Integer
     Private NumeroRighe As Integer
     Private NumPagine As Integer
+    Private NumPagParziale As Integer = 1
+    Private STARTC As Integer
+    Private ENDC As Integer
+    Private RIGHEfatte As Integer
 
     Friend WithEvents Label28 As System.Windows.Forms.Label
     Friend WithEvents RadioButton2 As System.Windows.Forms.RadioButton

@@ -92,6 +92,7 @@ Err_Sub:
     Dim STARTC As Integer
     Dim ENDC As Integer
     Dim NumPagine As Integer
+    Dim NumPagParziale As Integer = 1
     Dim RigaI As Integer
     Dim RigheAssegnatePerPagina As Integer
     Private Sub Button7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button7.Click

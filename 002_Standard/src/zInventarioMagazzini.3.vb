@@ -5,6 +5,7 @@ Partial Public Class zInventarioMagazzini
 
     Private objConnection2 As MySqlConnection
     Private objConnectionbis As MySqlConnection
+    Private objConnection3 As New MySqlConnection("Data Source=" & Principale.TextBoxiIndirizzo.Text & ";Database=" & Principale.TextBoxiDatabase.Text & ";User=" & Principale.TextBoxiUser.Text & ";Password=" & Principale.TextBoxiPassword.Text & ";Connect Timeout=30;")
     Private controlloDUE_ZERO As Integer
     Friend WithEvents RadioButton4 As System.Windows.Forms.RadioButton
     Friend WithEvents RadioButton5 As System.Windows.Forms.RadioButton

@@ -29,6 +29,10 @@ Partial Public Class zInventarioMagazzini
     Dim objConnection As MySqlConnection
     Dim NumeroRighe As Integer
     Dim NumPagine As Integer
+    Dim NumPagParziale As Integer = 1
+    Dim STARTC As Integer
+    Dim ENDC As Integer
+    Dim RIGHEfatte As Integer
     Dim SAllert As Integer
     Dim SRighe
 

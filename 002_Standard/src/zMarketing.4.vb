@@ -116,4 +116,7 @@ Partial Public Class zMarketing
 
 
 
+
+    Private Sub SituazioneMerce5()
+    End Sub
 End Class

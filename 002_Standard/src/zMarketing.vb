@@ -509,4 +509,7 @@ Partial Public Class zMarketing
 
     End Sub
 
+
+    Private Sub SituazioneMerce4()
+    End Sub
 End Class

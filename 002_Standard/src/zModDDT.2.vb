@@ -8,6 +8,10 @@ Partial Public Class zModDDT
     Private CLIENTE() As Integer
     Private NumeroRighe As Integer
     Private NumPagine As Integer
+    Private NumPagParziale As Integer = 1
+    Private STARTC As Integer
+    Private ENDC As Integer
+    Private RIGHEfatte As Integer
 
     Friend WithEvents Label29 As System.Windows.Forms.Label
     Friend WithEvents RadioButton2 As System.Windows.Forms.RadioButton

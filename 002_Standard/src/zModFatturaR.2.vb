@@ -12,6 +12,7 @@ Partial Public Class zModFatturaR
     ''' </summary>
     Dim CLIENTE() As Integer
     Dim NumeroRighe, STARTC, ENDC, NumPagine, RIGHEfatte, RigaI, RigheAssegnatePerPagina As Integer
+    Dim NumPagParziale As Integer = 1
 
     Friend WithEvents PrintDocument2 As System.Drawing.Printing.PrintDocument
     Friend WithEvents PrintDocument1 As System.Drawing.Printing.PrintDocument

@@ -6,6 +6,10 @@ Partial Public Class zModPreventivo
     Dim CLIENTE() As Integer
     Dim NumeroRighe As Integer
     Dim NumPagine As Integer
+    Dim NumPagParziale As Integer = 1
+    Dim STARTC As Integer
+    Dim ENDC As Integer
+    Dim RIGHEfatte As Integer
 
     Friend WithEvents ComboBox7 As System.Windows.Forms.ComboBox
     Friend WithEvents ComboBox8 As System.Windows.Forms.ComboBox

@@ -10,6 +10,7 @@ Partial Public Class zModRicevutaFiscale
     Private STARTC As Int32
     Private ENDC As Int32
     Private NumPagine As Int32
+    Private NumPagParziale As Int32 = 1
     Private RIGHEfatte As Int32
     Private RigaI As Int32
     Private RigheAssegnatePerPagina As Int32

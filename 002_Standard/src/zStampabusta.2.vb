@@ -4,6 +4,7 @@ Partial Public Class zStampabusta
     Inherits System.Windows.Forms.Form
 
     Friend WithEvents TextBox8 As System.Windows.Forms.TextBox
+    Dim problemi As Boolean = False
 
     Private Sub riempicomboclienti()
 

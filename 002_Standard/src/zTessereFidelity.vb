@@ -2,6 +2,7 @@ Partial Public Class zTessereFidelity
     Inherits System.Windows.Forms.Form
 
     Private objConnection, objConnectionbis As MySql.Data.MySqlClient.MySqlConnection
+    Private NUMEROCARTA As String
     Friend WithEvents Label22 As System.Windows.Forms.Label
     Friend WithEvents ComboBox5 As System.Windows.Forms.ComboBox
     Friend WithEvents ComboBox4 As System.Windows.Forms.ComboBox
@@ -121,5 +122,45 @@ Partial Public Class zTessereFidelity
         ComboBox3.Items.Add("SCALA")
         ComboBox3.Items.Add("SCARICA")
         ComboBox3.SelectedIndex = 0
+    End Sub
+
+    ''' <summary>
+    ''' Carica la tessera TextBox1.Text: punti nelle caselle, totali e titolare (come TessereFidelity).
+    ''' </summary>
+    Private Sub caricadatifidelity()
+        NUMEROCARTA = TextBox1.Text.Replace("'", "''")
+        If objConnection.State = ConnectionState.Closed Then objConnection.Open()
+        Dim strSQL As String, objCommand As MySql.Data.MySqlClient.MySqlCommand, objReader As MySql.Data.MySqlClient.MySqlDataReader
+        strSQL = "SELECT * FROM TessereFidelity WHERE CODICE=@codice"
+        objCommand = New MySql.Data.MySqlClient.MySqlCommand(strSQL, objConnection)
+        objCommand.Parameters.AddWithValue("@codice", TextBox1.Text)
+        objReader = objCommand.ExecuteReader
+        objReader.Read()
+        Dim cliente As Integer, DataEmissione As Date
+        cliente = objReader.Item(2)
+        DataEmissione = objReader.Item(3)
+        TextBox2.Text = objReader.Item(4)
+        TextBox3.Text = objReader.Item(5)
+        TextBox4.Text = objReader.Item(6)
+        TextBox5.Text = objReader.Item(7)
+        TextBox6.Text = objReader.Item(8)
+        TextBox7.Text = objReader.Item(9)
+        TextBox8.Text = objReader.Item(10)
+        TextBox10.Text = objReader.Item(11)
+        TextBox11.Text = objReader.Item(12)
+        TextBox12.Text = objReader.Item(13)
+        totali()
+        objReader.Close()
+
+        strSQL = "SELECT Cognome,Nome FROM Anagrafica WHERE ID=@id"
+        Dim objCommand2 As New MySql.Data.MySqlClient.MySqlCommand(strSQL, objConnection)
+        objCommand2.Parameters.AddWithValue("@id", cliente)
+        Dim objReader2 As MySql.Data.MySqlClient.MySqlDataReader = objCommand2.ExecuteReader
+        objReader2.Read()
+        GroupBox1.Text = "Tessera di " & objReader2.Item(0).ToString & " " & objReader2.Item(1).ToString
+        Label23.Text = objReader2.Item(0).ToString & " " & objReader2.Item(1).ToString
+        objReader2.Close()
+        GroupBox1.Visible = True
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
     End Sub
 End Class

@@ -10,6 +10,10 @@ Partial Public Class zVisualDDT
     ''' </summary>
     Private CLIENTE() As Integer
     Dim NumeroRighe As Integer, NumPagine As Integer
+    Dim NumPagParziale As Integer = 1
+    Dim STARTC As Integer
+    Dim ENDC As Integer
+    Dim RIGHEfatte As Integer
 
     Friend WithEvents RadioButton2 As System.Windows.Forms.RadioButton
     Friend WithEvents RadioButton1 As System.Windows.Forms.RadioButton

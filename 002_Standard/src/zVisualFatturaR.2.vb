@@ -6,6 +6,7 @@ Partial Public Class zVisualFatturaR
     Private NumeroRighe As Integer
     Private STARTC, ENDC As Integer
     Private NumPagine As Integer
+    Private NumPagParziale As Integer = 1
     Private RIGHEfatte, RigaI As Integer
     Private RigheAssegnatePerPagina As Integer
 

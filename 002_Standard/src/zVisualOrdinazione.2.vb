@@ -28,6 +28,14 @@ Partial Public Class zVisualOrdinazione
     Dim CLIENTE() As Integer
     Dim NumeroRighe As Integer
     Dim NumPagine As Integer
+    Dim NumPagParziale As Integer = 1
+    Dim STARTC As Integer
+    Dim ENDC As Integer
+    Dim RIGHEfatte As Integer
+    Dim FIVA1 As Integer
+    Dim FIVA2 As Integer
+    Dim FIVA3 As Integer
+    Dim FIVA4 As Integer
     Private Sub riempicomboclienti()
         On Error GoTo Errori
         ComboBox11.Items.Clear()

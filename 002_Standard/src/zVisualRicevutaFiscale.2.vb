@@ -6,6 +6,7 @@ Partial Public Class zVisualRicevutaFiscale
 
     Dim objConnection As MySqlConnection
     Dim CLIENTE(), NumeroRighe, STARTC, ENDC, NumPagine, RIGHEfatte, RigaI, RigheAssegnatePerPagina As Integer
+    Dim NumPagParziale As Integer = 1
 
     Friend WithEvents RadioButton2 As System.Windows.Forms.RadioButton
     Friend WithEvents RadioButton1 As System.Windows.Forms.RadioButton
