@@ -115,7 +115,15 @@ Namespace Global.System.Data.OleDb
                     While j < n AndAlso (Char.IsDigit(sql(j)) OrElse sql(j) = "."c)
                         j += 1
                     End While
-                    g.Add(New Gettone(Genere.Numero, sql.Substring(i, j - i)))
+                    If j < n AndAlso (Char.IsLetter(sql(j)) OrElse sql(j) = "_"c) Then
+                        ' A name may begin with digits (00V_OD): Jet reads it as one name.
+                        While j < n AndAlso (Char.IsLetterOrDigit(sql(j)) OrElse sql(j) = "_"c)
+                            j += 1
+                        End While
+                        g.Add(New Gettone(Genere.Nome, sql.Substring(i, j - i)))
+                    Else
+                        g.Add(New Gettone(Genere.Numero, sql.Substring(i, j - i)))
+                    End If
                     i = j
                 ElseIf Char.IsLetter(c) OrElse c = "_"c Then
                     Dim j As Integer = i

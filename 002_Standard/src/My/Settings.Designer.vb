@@ -43,6 +43,108 @@ Namespace My
                 Return defaultInstance
             End Get
         End Property
+
+        <Global.System.Configuration.UserScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("Test")>  _
+        Public Property SituazioneSistemaTS() As String
+            Get
+                Return CType(Me("SituazioneSistemaTS"),String)
+            End Get
+            Set
+                Me("SituazioneSistemaTS") = value
+            End Set
+        End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("https://localhost:8730/InvioTelematicoSS730pMtom")>  _
+        Public ReadOnly Property EndPointTestInvio() As String
+            Get
+                Return CType(Me("EndPointTestInvio"),String)
+            End Get
+        End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("https://localhost:8730/RicevutaPdf730")>  _
+        Public ReadOnly Property EndPointTestPDF() As String
+            Get
+                Return CType(Me("EndPointTestPDF"),String)
+            End Get
+        End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("https://localhost:8730/DettaglioErrori730")>  _
+        Public ReadOnly Property EndPointTestDettaglioErrori() As String
+            Get
+                Return CType(Me("EndPointTestDettaglioErrori"),String)
+            End Get
+        End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("https://localhost:8730/EsitoInvio")>  _
+        Public ReadOnly Property EndPointTestEsitoInvio() As String
+            Get
+                Return CType(Me("EndPointTestEsitoInvio"),String)
+            End Get
+        End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("https://localhost:8730/Documento")>  _
+        Public ReadOnly Property EndPointTestDocumento() As String
+            Get
+                Return CType(Me("EndPointTestDocumento"),String)
+            End Get
+        End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("https://localhost:8730/InvioTelematicoSS730pMtom")>  _
+        Public ReadOnly Property EndPointProduzioneInvio() As String
+            Get
+                Return CType(Me("EndPointProduzioneInvio"),String)
+            End Get
+        End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("https://localhost:8730/RicevutaPdf730")>  _
+        Public ReadOnly Property EndPointProduzionePDF() As String
+            Get
+                Return CType(Me("EndPointProduzionePDF"),String)
+            End Get
+        End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("https://localhost:8730/DettaglioErrori730")>  _
+        Public ReadOnly Property EndPointProduzioneDettaglioErrori() As String
+            Get
+                Return CType(Me("EndPointProduzioneDettaglioErrori"),String)
+            End Get
+        End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("https://localhost:8730/EsitoInvio")>  _
+        Public ReadOnly Property EndPointProduzioneEsitoInvio() As String
+            Get
+                Return CType(Me("EndPointProduzioneEsitoInvio"),String)
+            End Get
+        End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("https://localhost:8730/Documento")>  _
+        Public ReadOnly Property EndPointProduzioneDocumento() As String
+            Get
+                Return CType(Me("EndPointProduzioneDocumento"),String)
+            End Get
+        End Property
     End Class
 End Namespace
 
