@@ -6,7 +6,8 @@
 -- left to it; columns it adds to the tables below are already in place here.
 -- Load with: sqlite3 Database.mdb < Database.sql
 
--- Customers.
+-- Customers: StampaSchedaCliente prints 7-9 residence, 12-14 domicile, 18-19 mail, 20-25 phones;
+-- SchedaCliente writes 17 back as Piva.
 CREATE TABLE [Anagrafica] (
   [ID] INTEGER PRIMARY KEY AUTOINCREMENT,
   [RagioneSociale] TEXT COLLATE NOCASE,
@@ -15,7 +16,6 @@ CREATE TABLE [Anagrafica] (
   [CodiceFiscale] TEXT COLLATE NOCASE,
   [DataNascita] DATETIME,
   [Sesso] TEXT COLLATE NOCASE,
-  [Piva] TEXT COLLATE NOCASE,
   [ResCitta] TEXT COLLATE NOCASE,
   [ResVia] TEXT COLLATE NOCASE,
   [ResN] TEXT COLLATE NOCASE,
@@ -26,14 +26,15 @@ CREATE TABLE [Anagrafica] (
   [DomN] TEXT COLLATE NOCASE,
   [DomCap] TEXT COLLATE NOCASE,
   [DomStato] TEXT COLLATE NOCASE,
-  [Tel1] TEXT COLLATE NOCASE,
-  [Fax1] TEXT COLLATE NOCASE,
-  [Cell1] TEXT COLLATE NOCASE,
+  [Piva] TEXT COLLATE NOCASE,
   [Mail1] TEXT COLLATE NOCASE,
-  [Tel2] TEXT COLLATE NOCASE,
-  [Fax2] TEXT COLLATE NOCASE,
-  [Cell2] TEXT COLLATE NOCASE,
   [Mail2] TEXT COLLATE NOCASE,
+  [Tel1] TEXT COLLATE NOCASE,
+  [Tel2] TEXT COLLATE NOCASE,
+  [Fax1] TEXT COLLATE NOCASE,
+  [Fax2] TEXT COLLATE NOCASE,
+  [Cell1] TEXT COLLATE NOCASE,
+  [Cell2] TEXT COLLATE NOCASE,
   [Nota1] TEXT COLLATE NOCASE,
   [Nota2] TEXT COLLATE NOCASE,
   [Nota3] TEXT COLLATE NOCASE,
@@ -43,7 +44,7 @@ CREATE TABLE [Anagrafica] (
   [DomProvincia] TEXT COLLATE NOCASE
 );
 
--- Suppliers: same fields as Anagrafica, in the order of their INSERT (SchedaFornitore reads 17 as Piva).
+-- Suppliers: the layout of Anagrafica (SchedaFornitore reads 17 as Piva), then NomeMerce.
 CREATE TABLE [Fornitori] (
   [ID] INTEGER PRIMARY KEY AUTOINCREMENT,
   [RagioneSociale] TEXT COLLATE NOCASE,
@@ -122,7 +123,7 @@ CREATE TABLE [Rappresentanti] (
   [Cell2] TEXT COLLATE NOCASE
 );
 
--- Employees: the fields of Anagrafica.
+-- Employees: the layout of Anagrafica.
 CREATE TABLE [Dipendenti] (
   [ID] INTEGER PRIMARY KEY AUTOINCREMENT,
   [RagioneSociale] TEXT COLLATE NOCASE,
@@ -131,7 +132,6 @@ CREATE TABLE [Dipendenti] (
   [CodiceFiscale] TEXT COLLATE NOCASE,
   [DataNascita] DATETIME,
   [Sesso] TEXT COLLATE NOCASE,
-  [Piva] TEXT COLLATE NOCASE,
   [ResCitta] TEXT COLLATE NOCASE,
   [ResVia] TEXT COLLATE NOCASE,
   [ResN] TEXT COLLATE NOCASE,
@@ -142,14 +142,15 @@ CREATE TABLE [Dipendenti] (
   [DomN] TEXT COLLATE NOCASE,
   [DomCap] TEXT COLLATE NOCASE,
   [DomStato] TEXT COLLATE NOCASE,
-  [Tel1] TEXT COLLATE NOCASE,
-  [Fax1] TEXT COLLATE NOCASE,
-  [Cell1] TEXT COLLATE NOCASE,
+  [Piva] TEXT COLLATE NOCASE,
   [Mail1] TEXT COLLATE NOCASE,
-  [Tel2] TEXT COLLATE NOCASE,
-  [Fax2] TEXT COLLATE NOCASE,
-  [Cell2] TEXT COLLATE NOCASE,
   [Mail2] TEXT COLLATE NOCASE,
+  [Tel1] TEXT COLLATE NOCASE,
+  [Tel2] TEXT COLLATE NOCASE,
+  [Fax1] TEXT COLLATE NOCASE,
+  [Fax2] TEXT COLLATE NOCASE,
+  [Cell1] TEXT COLLATE NOCASE,
+  [Cell2] TEXT COLLATE NOCASE,
   [Nota1] TEXT COLLATE NOCASE,
   [Nota2] TEXT COLLATE NOCASE,
   [Nota3] TEXT COLLATE NOCASE,
@@ -249,17 +250,18 @@ CREATE TABLE [Preventivi] (
   [ARTIVA] TEXT COLLATE NOCASE
 );
 
--- Read by position: 4 N, 5 CAP, 6 Città, 7 Piva, 8 Via, 9 CF, 10 Stato, 12 Intestazione.
+-- Read by position as ClienteFatturaR, which the upgrade creates: 4 Città, 5 Via, 6 N, 7 CAP, 8 Piva,
+-- 9 CF, 10 Stato, 12 Intestazione.
 CREATE TABLE [ClienteFattura] (
   [Fattura] INTEGER PRIMARY KEY,
   [RagSociale] TEXT COLLATE NOCASE,
   [Cognome] TEXT COLLATE NOCASE,
   [Nome] TEXT COLLATE NOCASE,
+  [Città] TEXT COLLATE NOCASE,
+  [Via] TEXT COLLATE NOCASE,
   [N] TEXT COLLATE NOCASE,
   [CAP] TEXT COLLATE NOCASE,
-  [Città] TEXT COLLATE NOCASE,
   [Piva] TEXT COLLATE NOCASE,
-  [Via] TEXT COLLATE NOCASE,
   [CF] TEXT COLLATE NOCASE,
   [Stato] TEXT COLLATE NOCASE,
   [Provincia] TEXT COLLATE NOCASE,
@@ -271,11 +273,11 @@ CREATE TABLE [ClienteDDT] (
   [RagSociale] TEXT COLLATE NOCASE,
   [Cognome] TEXT COLLATE NOCASE,
   [Nome] TEXT COLLATE NOCASE,
+  [Città] TEXT COLLATE NOCASE,
+  [Via] TEXT COLLATE NOCASE,
   [N] TEXT COLLATE NOCASE,
   [CAP] TEXT COLLATE NOCASE,
-  [Città] TEXT COLLATE NOCASE,
   [Piva] TEXT COLLATE NOCASE,
-  [Via] TEXT COLLATE NOCASE,
   [CF] TEXT COLLATE NOCASE,
   [Stato] TEXT COLLATE NOCASE,
   [Provincia] TEXT COLLATE NOCASE,
@@ -287,11 +289,11 @@ CREATE TABLE [ClienteOrdinazione] (
   [RagSociale] TEXT COLLATE NOCASE,
   [Cognome] TEXT COLLATE NOCASE,
   [Nome] TEXT COLLATE NOCASE,
+  [Città] TEXT COLLATE NOCASE,
+  [Via] TEXT COLLATE NOCASE,
   [N] TEXT COLLATE NOCASE,
   [CAP] TEXT COLLATE NOCASE,
-  [Città] TEXT COLLATE NOCASE,
   [Piva] TEXT COLLATE NOCASE,
-  [Via] TEXT COLLATE NOCASE,
   [CF] TEXT COLLATE NOCASE,
   [Stato] TEXT COLLATE NOCASE,
   [Provincia] TEXT COLLATE NOCASE,
@@ -303,11 +305,11 @@ CREATE TABLE [ClientePreventivo] (
   [RagSociale] TEXT COLLATE NOCASE,
   [Cognome] TEXT COLLATE NOCASE,
   [Nome] TEXT COLLATE NOCASE,
+  [Città] TEXT COLLATE NOCASE,
+  [Via] TEXT COLLATE NOCASE,
   [N] TEXT COLLATE NOCASE,
   [CAP] TEXT COLLATE NOCASE,
-  [Città] TEXT COLLATE NOCASE,
   [Piva] TEXT COLLATE NOCASE,
-  [Via] TEXT COLLATE NOCASE,
   [CF] TEXT COLLATE NOCASE,
   [Stato] TEXT COLLATE NOCASE,
   [Provincia] TEXT COLLATE NOCASE,
@@ -500,7 +502,7 @@ CREATE TABLE [DatiPreventivi] (
 
 -- Goods, stock, price lists of the shop.
 
--- 3 description, 9 price, 12 kind (LENTE, LAC...), 17 supplier, 19 CE mark.
+-- 3 description, 9 price, 12 kind (LENTE, LAC...), 17 supplier, 19 CE mark, 20-22 Potere, Durata, TipoPM.
 CREATE TABLE [Merce] (
   [ID] INTEGER PRIMARY KEY AUTOINCREMENT,
   [CODBAR] TEXT COLLATE NOCASE,
@@ -522,10 +524,10 @@ CREATE TABLE [Merce] (
   [FornitoreNome] TEXT COLLATE NOCASE,
   [FornitoreID] INTEGER,
   [MarchioCE] TEXT COLLATE NOCASE DEFAULT 'NO',
-  [Immagine] TEXT COLLATE NOCASE,
   [Potere] TEXT COLLATE NOCASE,
   [Durata] INTEGER,
-  [TipoPM] TEXT COLLATE NOCASE
+  [TipoPM] TEXT COLLATE NOCASE,
+  [Immagine] TEXT COLLATE NOCASE
 );
 
 CREATE TABLE [Materiale] (

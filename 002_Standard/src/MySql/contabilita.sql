@@ -701,41 +701,34 @@ CREATE TABLE IF NOT EXISTS `Privacy` (
   `Data`    DATE
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
 
+-- Sales agents of a supplier: zSchedaFornitore reads 1 supplier, 2-3 name, 10-13 notes, 24-25 mobiles.
 CREATE TABLE IF NOT EXISTS `Rappresentanti` (
   `ID`             INT NOT NULL AUTO_INCREMENT PRIMARY KEY,
-  `RagioneSociale` VARCHAR(255),
+  `FornitoreID`    INT,
   `Cognome`        VARCHAR(255),
   `Nome`           VARCHAR(255),
-  `CodiceFiscale`  VARCHAR(255),
-  `DataNascita`    DATE,
-  `Sesso`          VARCHAR(255),
-  `ResCitta`       VARCHAR(255),
-  `ResVia`         VARCHAR(255),
-  `ResN`           VARCHAR(255),
-  `ResCap`         VARCHAR(255),
-  `ResStato`       VARCHAR(255),
-  `DomCitta`       VARCHAR(255),
-  `DomVia`         VARCHAR(255),
-  `DomN`           VARCHAR(255),
-  `DomCap`         VARCHAR(255),
-  `DomStato`       VARCHAR(255),
-  `Piva`           VARCHAR(255),
-  `Mail1`          VARCHAR(255),
-  `Mail2`          VARCHAR(255),
+  `RagioneSociale` VARCHAR(255),
   `Tel1`           VARCHAR(255),
   `Tel2`           VARCHAR(255),
   `Fax1`           VARCHAR(255),
-  `Fax2`           VARCHAR(255),
-  `Cell1`          VARCHAR(255),
-  `Cell2`          VARCHAR(255),
+  `Mail1`          VARCHAR(255),
+  `Mail2`          VARCHAR(255),
   `Nota1`          VARCHAR(255),
   `Nota2`          VARCHAR(255),
   `Nota3`          VARCHAR(255),
   `Nota4`          VARCHAR(255),
-  `Data`           DATE,
+  `ResCitta`       VARCHAR(255),
+  `ResVia`         VARCHAR(255),
+  `ResN`           VARCHAR(255),
+  `ResCap`         VARCHAR(255),
   `ResProvincia`   VARCHAR(255),
-  `DomProvincia`   VARCHAR(255),
-  `FornitoreID`    INT
+  `ResStato`       VARCHAR(255),
+  `CodiceFiscale`  VARCHAR(255),
+  `Piva`           VARCHAR(255),
+  `DataNascita`    DATE,
+  `Data`           DATE,
+  `Cell1`          VARCHAR(255),
+  `Cell2`          VARCHAR(255)
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
 
 -- Read by position: 11 Fatto (S/N), 12 Datafatto, 13-15 Campo4-6, 17 Cliente; 16 is named by no statement.
