@@ -717,6 +717,12 @@ Partial Class Principale
         TextBoxRinnovo.TabIndex = 247
         TextBoxRinnovo.Text = "0"
         TextBoxRinnovo.Visible = False
+        TextBoxAggAuto.Location = New System.Drawing.Point(751, 201)
+        TextBoxAggAuto.Margin = New System.Windows.Forms.Padding(4)
+        TextBoxAggAuto.Name = "TextBoxAggAuto"
+        TextBoxAggAuto.Size = New System.Drawing.Size(16, 22)
+        TextBoxAggAuto.TabIndex = 249
+        TextBoxAggAuto.Visible = False
         Label87.AutoSize = True
         Label87.Location = New System.Drawing.Point(17, 51)
         Label87.Margin = New System.Windows.Forms.Padding(4, 0, 4, 0)

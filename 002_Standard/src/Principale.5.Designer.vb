@@ -69,6 +69,7 @@ Partial Class Principale
         Me.Controls.Add(Me.Label85)
         Me.Controls.Add(Me.Label86)
         Me.Controls.Add(Me.TextBoxRinnovo)
+        Me.Controls.Add(Me.TextBoxAggAuto)
         Me.Controls.Add(Me.Label84)
         Me.Controls.Add(Me.Label83)
         Me.Controls.Add(Me.DBOLcorrente)

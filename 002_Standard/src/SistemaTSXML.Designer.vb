@@ -959,4 +959,5 @@ Partial Class SistemaTSXML
         Me.ResumeLayout(False)
 
     End Sub
+    Private components As System.ComponentModel.IContainer
 End Class
