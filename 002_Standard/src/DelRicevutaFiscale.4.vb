@@ -186,7 +186,7 @@ myerror:
             TextBox10.Text = ""
         End If
         co = TextBox10.Text
-        Dim virgola() As String = Split(co, ",")
+        Dim virgola() As String = Strings.Split(co, ",")
         ' UBound of the split pieces counts the commas: "1,2,3" gives 2, so more than one decimal
         ' comma is rejected.
         c = UBound(virgola)
@@ -250,7 +250,7 @@ myerror:
             TextBox12.Text = "0,00"
         End If
         co = TextBox12.Text
-        Dim virgola() As String = Split(co, ",")
+        Dim virgola() As String = Strings.Split(co, ",")
         c = UBound(virgola)
         If c > 1 Then
             TextBox12.Text = "0,00"
@@ -308,7 +308,7 @@ myerror:
             TextBox14.Text = "0,00"
         End If
         co = TextBox14.Text
-        Dim virgola() As String = Split(co, ",")
+        Dim virgola() As String = Strings.Split(co, ",")
         c = UBound(virgola)
         If c > 1 Then
             TextBox14.Text = "0,00"
@@ -464,7 +464,7 @@ myerror:
         ' - 1.
         DataGridView1.Rows.Add(1)
         'Verifica se prezzo è già scomposto se non è scomposto tramuta il numero in 20,00 per esempio
-        If UBound(Split(TextBox12.Text, ",")) = 1 Then
+        If UBound(Strings.Split(TextBox12.Text, ",")) = 1 Then
             co = ""
         Else
 
@@ -490,7 +490,7 @@ myerror:
         End If
 
         'Verifica se Cifra è già scomposta se non è scomposta tramuta il numero in 20,00 per esempio
-        If UBound(Split(TextBox14.Text, ",")) = 1 Then
+        If UBound(Strings.Split(TextBox14.Text, ",")) = 1 Then
             co = ""
         Else
             co = ",00"

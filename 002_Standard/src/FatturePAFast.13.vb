@@ -204,7 +204,7 @@ Partial Public Class FatturePAFast
                     ' characters 0-34, 35-69 and 70-79.
                     Dim MultilineDesc As Integer = Int(DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length / (IntDescPro + 1)) + 1
                     Dim SubStrLen As Integer = 0
-                    For A = 0 To MultilineDesc - 1 'Mulilinee della Descrizione
+                    For A As Integer = 0 To MultilineDesc - 1 'Mulilinee della Descrizione
                         If DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length > (A + 1) * IntDescPro Then
                             SubStrLen = IntDescPro
                             e.Graphics.DrawString(DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Substring(IntDescPro * A, SubStrLen), ArialNormale10a, System.Drawing.Brushes.Black, 148, 280 + (PAG * 25) - ((NumPagParziale - 1) * RigheAssegnatePerPagina * 25))

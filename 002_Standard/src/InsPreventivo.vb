@@ -97,7 +97,7 @@ Partial Public Class InsPreventivo
         TextBox17.Text = "0,00"
         ' Day and month are not zero-padded, so the fifth of March comes out as "5/3/" followed by
         ' the year.
-        TextBox2.Text = Day(Today) & "/" & Month(Today) & "/" & Year(Today)
+        TextBox2.Text = DateAndTime.Day(Today) & "/" & Month(Today) & "/" & Year(Today)
         Exit Sub
 
 ' Reaching this label ends the sub. Any fill step after the one that raised the error is not run,

@@ -259,6 +259,154 @@ Partial Public Class SchedaPaziente
 
     End Sub
 
+    Private Sub TextBoxAnnesi_OS_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+        MostraMenuCampo(sender, e, MenuAnnesi)
+    End Sub
+
+    Private Sub TextBoxCongiuntiva_OD_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+        MostraMenuCampo(sender, e, MenuCongiuntiva)
+    End Sub
+
+    Private Sub TextBoxCongiuntiva_OS_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+        MostraMenuCampo(sender, e, MenuCongiuntiva)
+    End Sub
+
+    Private Sub TextBoxCornea_OD_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+        MostraMenuCampo(sender, e, MenuCornea)
+    End Sub
+
+    Private Sub TextBoxCornea_OS_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+        MostraMenuCampo(sender, e, MenuCornea)
+    End Sub
+
+    Private Sub TextBoxCamera_anteriore_OD_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+        MostraMenuCampo(sender, e, MenuCameraAnteriore)
+    End Sub
+
+    Private Sub TextBoxCamera_anteriore_OS_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+        MostraMenuCampo(sender, e, MenuCameraAnteriore)
+    End Sub
+
+    Private Sub TextBoxIride_OD_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+        MostraMenuCampo(sender, e, MenuIride)
+    End Sub
+
+    Private Sub TextBoxIride_OS_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+        MostraMenuCampo(sender, e, MenuIride)
+    End Sub
+
+    Private Sub TextBoxPupilla_OD_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+        MostraMenuCampo(sender, e, MenuPupilla)
+    End Sub
+
+    Private Sub TextBoxPupilla_OS_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+        MostraMenuCampo(sender, e, MenuPupilla)
+    End Sub
+
+    Private Sub TextBoxCristallino_OD_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+        MostraMenuCampo(sender, e, MenuCristallino)
+    End Sub
+
+    Private Sub TextBoxCristallino_OS_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+        MostraMenuCampo(sender, e, MenuCristallino)
+    End Sub
+
+    Private Sub TextBoxFundus_OD_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+        MostraMenuCampo(sender, e, MenuFundus)
+    End Sub
+
+    Private Sub TextBoxFundus_OS_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+        MostraMenuCampo(sender, e, MenuFundus)
+    End Sub
+
+    Private Sub TextBoxGonioscopia_OD_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+        MostraMenuCampo(sender, e, MenuGonioscopia)
+    End Sub
+
+    Private Sub TextBoxGonioscopia_OS_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+        MostraMenuCampo(sender, e, MenuGonioscopia)
+    End Sub
+
+    Private Sub TextBoxTestHessLancaster_OD_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+        MostraMenuCampo(sender, e, MenuTestHessLancaster)
+    End Sub
+
+    Private Sub TextBoxTestHessLancaster_OS_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+        MostraMenuCampo(sender, e, MenuTestHessLancaster)
+    End Sub
+
+    Private Sub TextBoxOCT_OD_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+        MostraMenuCampo(sender, e, MenuOCT)
+    End Sub
+
+    Private Sub TextBoxOCT_OS_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+        MostraMenuCampo(sender, e, MenuOCT)
+    End Sub
+
+    Private Sub TextBoxCampo_Visivo_OD_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+        MostraMenuCampo(sender, e, MenuCampoVisivo)
+    End Sub
+
+    Private Sub TextBoxCampo_Visivo_OS_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+        MostraMenuCampo(sender, e, MenuCampoVisivo)
+    End Sub
+
+    Private Sub TextBoxTopografia_OD_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+        MostraMenuCampo(sender, e, MenuTopografia)
+    End Sub
+
+    Private Sub TextBoxTopografia_OS_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+        MostraMenuCampo(sender, e, MenuTopografia)
+    End Sub
+
+    Private Sub TextBoxCover_Test_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+        MostraMenuCampo(sender, e, MenuCoverTest)
+    End Sub
+
+    Private Sub TextBoxCover_Test2_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+        MostraMenuCampo(sender, e, MenuCoverTest)
+    End Sub
+
+    Private Sub TextBoxMotilitàOculoEstrinseca_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+        MostraMenuCampo(sender, e, MenuMotilitàOculoEstrinseca)
+    End Sub
+
+    Private Sub TextBoxPuntoProssimoConvergenza_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+        MostraMenuCampo(sender, e, MenuPuntoProssimoConvergenza)
+    End Sub
+
+    Private Sub TextBoxLang_II_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+        MostraMenuCampo(sender, e, MenuLangII)
+    End Sub
+
+    Private Sub TextBoxTest_Ishihara_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+        MostraMenuCampo(sender, e, MenuTestIshihara)
+    End Sub
+
+    Private Sub TextBoxConclusioni_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+        MostraMenuCampo(sender, e, MenuConclusioni)
+    End Sub
+
+    Private Sub TextBoxPrescrizione_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+        MostraMenuCampo(sender, e, MenuPrescrizioni)
+    End Sub
+
+    Private Sub TextBoxPatologie_MouseClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+        TextBoxPatologie_MouseDown(sender, e)
+    End Sub
+
+    ''' <summary>
+    ''' As for TextBoxAnnesi_OD: the box gets focus, and a right click opens the section's menu of
+    ''' ready-made texts at the cursor.
+    ''' </summary>
+    Private Sub MostraMenuCampo(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs, ByVal menu As ContextMenuStrip)
+        CType(sender, Control).Focus()
+        Select Case e.Button
+            Case Windows.Forms.MouseButtons.Right
+                menu.Show(MousePosition.X, MousePosition.Y)
+        End Select
+    End Sub
+
     Private Sub TextBoxAnnesi_OD_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBoxAnnesi_OD.TextChanged
 
     End Sub

@@ -94,7 +94,7 @@ Partial Public Class SincronizzaAOL
             Dim rdr3 As OleDbDataReader = cmd3.ExecuteReader()
 
             Dim Quer3 As String = ""
-            For X = 0 To Ris - 1 Step 1
+            For X As Integer = 0 To Ris - 1 Step 1
                 ProgressBar12.Value = X + 1
                 rdr3.Read()
                 ' Column 0 of the local table is taken as its ID.
@@ -288,7 +288,7 @@ Partial Public Class SincronizzaAOL
             Dim rdr3 As OleDbDataReader = cmd3.ExecuteReader()
 
             Dim Quer3 As String = ""
-            For X = 0 To Ris - 1 Step 1
+            For X As Integer = 0 To Ris - 1 Step 1
                 ProgressBar13.Value = X + 1
                 rdr3.Read()
                 Quer3 = ""

@@ -124,7 +124,7 @@ Partial Public Class SistemaTSUtility
             ProgressBar4.Value = 0
 
             ' Row 1 is included, so a header row goes through the same checks as data rows.
-            For x = 1 To TotaleRighe - 1
+            For x As Integer = 1 To TotaleRighe - 1
 
                 RigaOK = True
 

@@ -23,6 +23,7 @@ Partial Class VisualFattura
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Me.TextBox24 = New System.Windows.Forms.TextBox
+        Me.SortingDirection = New System.Windows.Forms.TextBox
         Me.Label34 = New System.Windows.Forms.Label
         Me.TextBox13 = New System.Windows.Forms.TextBox
         Me.Label18 = New System.Windows.Forms.Label
@@ -155,6 +156,11 @@ Partial Class VisualFattura
         Me.TextBox24.TabIndex = 597
         Me.TextBox24.Text = "0"
         Me.TextBox24.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        '
+        'SortingDirection
+        '
+        Me.SortingDirection.Name = "SortingDirection"
+        Me.SortingDirection.Visible = False
         Me.Label34.AutoSize = True
         Me.Label34.BackColor = System.Drawing.SystemColors.Control
         Me.Label34.Location = New System.Drawing.Point(478, 14)
@@ -928,6 +934,7 @@ Partial Class VisualFattura
         Me.Controls.Add(Me.Button2)
         Me.Controls.Add(Me.TextBox172)
         Me.Controls.Add(Me.TextBox24)
+        Me.Controls.Add(Me.SortingDirection)
         Me.Controls.Add(Me.Label34)
         Me.Controls.Add(Me.TextBox13)
         Me.Controls.Add(Me.Label18)
@@ -1072,4 +1079,5 @@ Partial Class VisualFattura
     Friend WithEvents PictureBox2 As System.Windows.Forms.PictureBox
     Friend WithEvents PictureBox3 As System.Windows.Forms.PictureBox
     Friend WithEvents TextBox24 As System.Windows.Forms.TextBox
+    Friend WithEvents SortingDirection As System.Windows.Forms.TextBox
 End Class

@@ -273,7 +273,7 @@ Partial Public Class ecommerce
 
                 ' The loop reads as many rows as the earlier count query returned. If fewer rows
                 ' come back, Read returns False and Item throws, which lands in the Catch below.
-                For x = 0 To RICcodbar2 - 1
+                For x As Integer = 0 To RICcodbar2 - 1
                     mydatareader2.Read()
                     ComboBoxNomeImmagine.Items.Add(mydatareader2.Item(1))
                     ComboBoxIDImmagine.Items.Add(mydatareader2.Item(0))

@@ -50,7 +50,7 @@ Partial Public Class zDelFattura
         ' There is one row per VAT rate IVA1 to IVA4. The amount columns start at "0,00" in the
         ' comma-decimal format the other fields use.
         DataGridView2.Rows.Add(4)
-        For x = 0 To 3
+        For x As Integer = 0 To 3
             DataGridView2.Rows(x).Cells(0).Value = "0,00"
             Select Case x
                 Case 0
@@ -175,7 +175,7 @@ Partial Public Class zDelFattura
         If quanteiva > 0 Then
             ' This reads as many rows as the earlier count returned. ComboBox6 is not cleared
             ' first, so a second call would add the codes again.
-            For x = 0 To quanteiva - 1
+            For x As Integer = 0 To quanteiva - 1
                 objReader.Read()
                 Codice = objReader(0).ToString
                 ComboBox6.Items.Add(Codice)
@@ -230,7 +230,7 @@ Partial Public Class zDelFattura
             Dim objReader2nn As MySqlDataReader
             objReader2nn = objCommand2nn.ExecuteReader
             'riempie la combobox
-            For x = 0 To Q - 1
+            For x As Integer = 0 To Q - 1
                 objReader2nn.Read()
                 ComboBox1.Items.Add(objReader2nn(0))
             Next
@@ -296,7 +296,7 @@ Gestione:
             Dim objReader As MySqlDataReader
             objReader = objCommand.ExecuteReader
             'riempie la combobox
-            For x = 0 To Q - 1
+            For x As Integer = 0 To Q - 1
                 objReader.Read()
                 ComboBox5.Items.Add(objReader(0))
             Next
@@ -354,7 +354,7 @@ Gestione:
             Dim objCommand As New MySqlCommand(sql, objConnection)
             Dim objReader As MySqlDataReader
             objReader = objCommand.ExecuteReader
-            For x = 0 To Q - 1
+            For x As Integer = 0 To Q - 1
                 objReader.Read()
                 ' A customer with a RagioneSociale is shown as "RagioneSociale (Cognome Nome)";
                 ' otherwise only "Cognome Nome" is shown.

@@ -162,7 +162,7 @@ Partial Public Class zInsDDT
         ' CLIENTE is indexed in step with the ComboBox1 items. Button2 sets Immediata to 1 before
         ' calling this, which makes Scel 0.
         If Immediata = 0 Then
-            Scel = CLIENTE.Item(ComboBox1.SelectedIndex)
+            Scel = CLIENTE(ComboBox1.SelectedIndex)
         Else
             Scel = 0
         End If

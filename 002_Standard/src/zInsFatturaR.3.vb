@@ -5,9 +5,6 @@ Partial Public Class zInsFatturaR
 
     Private Sub inserisciriga()
 
-        ' This turns off any unstructured handler, so errors reach the Catch as exceptions.
-        On Error GoTo 0
-
         Try
 
             ' Every later write targets Rows.Count - 1, taken to be the row just added here.
@@ -156,8 +153,6 @@ Partial Public Class zInsFatturaR
     End Sub
 
     Private Sub DataGridView1_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
-        On Error GoTo 0
-
         Try
 
             ' Deletion acts on CurrentRow, which may differ from the row under the pointer.
