@@ -245,7 +245,7 @@ Partial Public Class Principale
 
 
         Me.WindowState = FormWindowState.Minimized
-        Dim i As Integer = Int(Environment.OSVersion.ToString.Substring(20, 2).Replace(".", ""))
+        Dim i As Integer = Environment.OSVersion.Version.Major
 
 
         CaricaOpzioniAudio()
