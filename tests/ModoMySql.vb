@@ -1,0 +1,149 @@
+Imports System.IO
+Imports System.Reflection
+Imports System.Text
+Imports MySql.Data.MySqlClient
+Imports NUnit.Framework
+
+' The switch to the MySQL mode through Opzioni > Server Remoto (ServerRemoto), with Table19's iNet row
+' pointing at the MariaDB of the tests (127.0.0.1, contabilita, ottica/ottica), then a z form on it.
+' The forms are the program's default instances (My.Forms), as Principale opens them. Principale's
+' start-up is not run: the licence stays locked and the internet check stays "0" (the maker's site
+' and database fail here), so ATTIVA would refuse; MODIFICA is the way the code leaves.
+<TestFixture>
+Public Class ModoMySql
+
+    Private Const Server As String = "Data Source=127.0.0.1;Database=contabilita;User=ottica;Password=ottica;"
+
+    <Test>
+    Public Sub ServerRemotoPassaAMySqlEzAnagraficaClientiLeggeMariaDB()
+        File.Delete(Path.Combine(Application.StartupPath, "Database.mdb"))
+        File.Delete(Path.Combine(Application.StartupPath, "Error.log"))
+        ' A fresh remote database from the shipped schema (the start script makes it again).
+        Leggi("DROP DATABASE contabilita", "")
+        Using avvio As Process = Process.Start(New ProcessStartInfo(Path.GetFullPath(Path.Combine(Application.StartupPath, "..", "..", "..", "..", "stubs", "mariadb", "start"))) With {.UseShellExecute = False})
+            avvio.WaitForExit()
+            Assert.AreEqual(0, avvio.ExitCode, "stubs/mariadb/start")
+        End Using
+        Sqlite("Database.mdb", ".read '" & Path.GetFullPath(Path.Combine(Application.StartupPath, "..", "..", "..", "..", "002_Standard", "src", "Database.sql")) & "'")
+        Dim messaggi As New List(Of String)
+        Dim timer As New Timer With {.Interval = 100}
+        AddHandler timer.Tick, Sub() RispondiMessaggi(messaggi)
+        timer.Start()
+
+        Dim riga As DataGridViewRow
+        Try
+            Dim principale As Standard.Principale = Modulo("Principale")
+            Casella(principale, "TextBox5").Text = Application.StartupPath & "\Database.mdb"
+            Casella(principale, "TextBox1").Text = "Amministratore"
+            Casella(principale, "TextBox6").Text = "Gestore"
+            Assert.AreEqual("0", Casella(principale, "TextBoxInternetCheck").Text)
+
+            ' The row that Identifica (the four boxes) and ATTIVA (InsNuovo) write.
+            Dim remoto As Form = Apri("ServerRemoto")
+            Assert.AreEqual("NON ATTIVO", Casella(remoto, "Label11").Text)
+            For Each valore As String() In {New String() {"TextBox1", "127.0.0.1"}, New String() {"TextBox2", "contabilita"}, New String() {"TextBox3", "ottica"}, New String() {"TextBox4", "ottica"}}
+                Casella(remoto, valore(0)).Text = valore(1)
+            Next
+            remoto.GetType().GetMethod("InsNuovo", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(remoto, Nothing)
+            remoto.Close()
+
+            ' Opened again, the form reads the active row; MODIFICA, answered Yes, switches the program.
+            remoto = Apri("ServerRemoto")
+            Assert.AreEqual("ATTIVO", Casella(remoto, "Label11").Text)
+            Assert.AreEqual("127.0.0.1", Casella(remoto, "TextBox1").Text)
+            Clic(remoto, "Button4")
+            remoto.Close()
+            ' On a database never switched to, the upgrade asks (its options table is new) about birthday reminders.
+            Assert.AreEqual(3, messaggi.Count, String.Join(" / ", messaggi))
+            Assert.AreEqual("Il servizio è già attivo. Modificare i parametri?", messaggi(0))
+            StringAssert.Contains("compleanni", messaggi(1))
+            Assert.AreEqual("Operazione Eseguita", messaggi(2))
+            Assert.AreEqual("127.0.0.1|contabilita|ottica|ottica", String.Join("|", {"TextBoxiIndirizzo", "TextBoxiDatabase", "TextBoxiUser", "TextBoxiPassword"}.Select(Function(n) Casella(principale, n).Text)))
+            For Each nome As String In {"TextBoxiSystem", "TextBoxiAnagrafica", "TextBoxiMerce", "TextBoxiPreventivi", "TextBoxiContabilità", "TextBoxiScadenzario", "TextBoxiAccount"}
+                Assert.AreEqual("1", Casella(principale, nome).Text, nome)
+            Next
+            Assert.AreEqual("ON|SI|SI|SI|SI|SI|SI", Sqlite("Database.mdb", "SELECT CampoA1,CampoA6,CampoA7,CampoA8,CampoA9,CampoA10,CampoA11 FROM Table19 WHERE CODICE='iNet'"))
+            ' AggiornaDBINTERNET ran on MariaDB (it made SetPointFidelity, with its four rows); MODIFICA logged.
+            Assert.AreEqual(4, Leggi("SELECT count(*) FROM SetPointFidelity", ""))
+            Assert.Greater(Leggi("SELECT count(*) FROM Operazioni WHERE Testo='MODIFICATO SISTEMA iNet' AND Utente=@valore", "Gestore"), 0)
+
+            ' A client written on MariaDB is listed by zAnagraficaClienti, opened as the Clienti menu does.
+            Dim cognome As String = "Prova" & DateTime.Now.Ticks
+            Using cn As New MySqlConnection(Server)
+                cn.Open()
+                Dim cmd As New MySqlCommand("INSERT INTO Anagrafica (RagioneSociale,Cognome,Nome,Tel1) VALUES ('',@Cognome,'Mario','0123456')", cn)
+                cmd.Parameters.AddWithValue("@Cognome", cognome)
+                cmd.ExecuteNonQuery()
+            End Using
+            Dim clienti As Form = Apri("zAnagraficaClienti")
+            Dim griglia As DataGridView = Casella(clienti, "DataGridView1")
+            riga = griglia.Rows.Cast(Of DataGridViewRow).FirstOrDefault(Function(r) cognome.Equals(r.Cells(2).Value))
+            clienti.Close()
+        Finally
+            timer.Stop()
+            ' Later tests get a new default Principale, with the plain forms' flags.
+            Dim forms As Object = GetType(Standard.Principale).Assembly.GetType("Standard.My.MyProject").GetProperty("Forms", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing)
+            forms.GetType().GetProperty("Principale").SetValue(forms, Nothing)
+        End Try
+        Assert.IsNotNull(riga, "row in the grid")
+        Assert.AreEqual("Mario", riga.Cells(3).Value)
+        Assert.AreEqual(3, messaggi.Count, String.Join(" / ", messaggi))
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+    End Sub
+
+    ' The form's default instance, opened as Principale opens it (MdiParent = Principale, Show). Principale
+    ' itself is not on screen (its start-up does not run here), so the child's Load and Shown, which the
+    ' screen would raise, are raised here.
+    Private Shared Function Apri(ByVal nome As String) As Form
+        Dim form As Form = Modulo(nome)
+        form.MdiParent = Modulo("Principale")
+        form.Show()
+        For Each evento As String In {"OnLoad", "OnShown"}
+            GetType(Form).GetMethod(evento, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(form, New Object() {EventArgs.Empty})
+        Next
+        Return form
+    End Function
+
+    Private Shared Function Modulo(ByVal nome As String) As Form
+        Dim forms As Object = GetType(Standard.Principale).Assembly.GetType("Standard.My.MyProject").GetProperty("Forms", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing)
+        Return forms.GetType().GetProperty(nome).GetValue(forms)
+    End Function
+
+    Private Shared Function Casella(ByVal form As Form, ByVal nome As String) As Control
+        Return form.GetType().GetProperty(nome, BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic).GetValue(form)
+    End Function
+
+    Private Shared Sub Clic(ByVal form As Form, ByVal nome As String)
+        GetType(Button).GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Casella(form, nome), New Object() {EventArgs.Empty})
+    End Sub
+
+    ' A message box is recorded and answered: Yes to a question, OK to a notice.
+    Private Shared Sub RispondiMessaggi(ByVal messaggi As List(Of String))
+        For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
+            If f.GetType().Name = "MessageBoxForm" AndAlso f.Visible Then
+                Dim testo As String = f.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f)
+                messaggi.Add(testo)
+                f.DialogResult = If(testo.EndsWith("?"), DialogResult.Yes, DialogResult.OK)
+            End If
+        Next
+    End Sub
+
+    Private Shared Function Leggi(ByVal sql As String, ByVal valore As String) As Integer
+        Using cn As New MySqlConnection(Server)
+            cn.Open()
+            Dim cmd As New MySqlCommand(sql, cn)
+            cmd.Parameters.AddWithValue("@valore", valore)
+            Return CInt(If(cmd.ExecuteScalar(), 0))
+        End Using
+    End Function
+
+    Private Shared Function Sqlite(ByVal db As String, ByVal comando As String) As String
+        Dim info As New ProcessStartInfo("sqlite3", """" & Path.Combine(Application.StartupPath, db) & """ """ & comando & """") With {
+            .UseShellExecute = False, .RedirectStandardOutput = True, .StandardOutputEncoding = Encoding.UTF8}
+        Using p As Process = Process.Start(info)
+            Sqlite = p.StandardOutput.ReadToEnd().Trim()
+            p.WaitForExit()
+        End Using
+    End Function
+
+End Class
