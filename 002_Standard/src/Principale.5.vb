@@ -858,7 +858,7 @@ Partial Public Class Principale
             ConnessioneIMP.Close()
         End If
         CreaTabellaSeManca("SistemaTSCassa", "create table SistemaTSCassa (ID COUNTER primary key, NumeroCassa text(255))")
-        AggiungiColonneSeMancano("StoricoListaVendite", "NumCassa", New String() {"NumCassa text(255)"}, "UPDATE StoricoListaVendite SET NumCassa=''")
+        AggiungiColonneSeMancano("StoricoListaVendite", "NumeroCassa", New String() {"NumeroCassa text(255)"}, "UPDATE StoricoListaVendite SET NumeroCassa=''")
     End Sub
 
     ''' <summary>

@@ -272,7 +272,7 @@ Partial Public Class SistemaTSGestione
         If TextBox2.Text = "Scontrino" Then
 
             If objConnection.State = ConnectionState.Closed Then objConnection.Open()
-            str = "UPDATE StoricoListaVendite SET NumCassa=? WHERE IDLista=?"
+            str = "UPDATE StoricoListaVendite SET NumeroCassa=? WHERE IDLista=?"
             cmd = New OleDbCommand(str, objConnection)
             cmd.Parameters.AddWithValue("?", TextBox21.Text)
             cmd.Parameters.AddWithValue("?", CInt(TextBox6.Text))

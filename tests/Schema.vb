@@ -1,0 +1,105 @@
+Imports System.IO
+Imports System.Reflection
+Imports System.Text
+Imports NUnit.Framework
+
+' The start-up upgrade (Principale.AggiornaDB, as Principale_Load runs it) on the database files made
+' from the schemas beside the sources, in the test output folder (the program's StartupPath there).
+<TestFixture>
+Public Class Schema
+
+    ' The tables of Database.mdb: those shipped in Database.sql and those the upgrade creates (not those that
+    ' other forms create when they open, nor the names the code misspells).
+    Private Const Tabelle As String =
+        "ARTIVA AggiornamentiV Allarme Anagrafica AnagraficaDip BAdvisor CaricoPerRemoto Chicago3iTemp ClienteDDT ClienteFattura ClienteFatturaR " &
+        "ClienteOrdinazione ClientePreventivo ClienteRicevutaFiscale Comuni ContattiFornitori ContenutoDDT ContenutoFattura ContenutoFatturaR " &
+        "ContenutoOrdinazione ContenutoPreventivo ContenutoRicevutaFiscale ContenutoVolantini ContiPD DBVolantini DDT DateListini DatiDDT " &
+        "DatiFatture DatiHardware DatiMail DatiOrdinazione DatiPreventivi DatiSoftware DettaglioLenteDX DettaglioLenteSX DettaglioMontatura " &
+        "Dipendenti DitronMI320EJTemp DitronNessoTemp DitronProgressTemp DitronQuadraTemp DitronRS40EJTemp DocFtPA DurataLAC Fatture " &
+        "FattureElettroniche FattureElettronicheCorpoSalvaAllegati FattureElettronicheCorpoSalvaDatiBeniServiziCA " &
+        "FattureElettronicheCorpoSalvaDatiBeniServiziDG FattureElettronicheCorpoSalvaDatiBeniServiziDL " &
+        "FattureElettronicheCorpoSalvaDatiBeniServiziSM FattureElettronicheCorpoSalvaDatiDDTDDT FattureElettronicheCorpoSalvaDatiDDTDT " &
+        "FattureElettronicheCorpoSalvaDatiDDTFP FattureElettronicheCorpoSalvaDatiGeneraliCP FattureElettronicheCorpoSalvaDatiGeneraliDG " &
+        "FattureElettronicheCorpoSalvaDatiGeneraliSM FattureElettronicheCorpoSalvaDatiPagamento FattureElettronicheCorpoSalvaDatiRiferimentoDCE " &
+        "FattureElettronicheCorpoSalvaDatiRiferimentoDCO FattureElettronicheCorpoSalvaDatiRiferimentoDFC " &
+        "FattureElettronicheCorpoSalvaDatiRiferimentoDR FattureElettronicheCorpoSalvaDatiRiferimentoDSAL " &
+        "FattureElettronicheCorpoSalvaDatiRiferimentoDV FattureElettronicheCorpoSalvaDatiRiferimentoOA FattureElettronicheIntestazioneSalvaCC " &
+        "FattureElettronicheIntestazioneSalvaCP FattureElettronicheIntestazioneSalvaDT FattureElettronicheIntestazioneSalvaRF " &
+        "FattureElettronicheIntestazioneSalvaTI FattureElettronichePA12 FattureElettronichePA12CorpoSalvaDatiBeniServiziDL " &
+        "FattureElettronichePA12IntestazioneSalvaDT FattureElettronichePR12 FattureElettronichePR12CorpoSalvaDatiBeniServiziDL " &
+        "FattureElettronichePR12IntestazioneSalvaDT FattureR FileGruppo FirmaFacile Fornitori FtPAIntestazioneCP GiftCard ImmaginiCliente " &
+        "IntestazioneDDT IntestazioneFattura IntestazioneFatturaR IntestazioneOrdinazione IntestazionePreventivi IntestazioneRicevutaFiscale " &
+        "IvaFatture IvaFattureR IvaOrdinazioni IvaPreventivi IvaRicFisc KUBEFTemp LentiOcchialiDX LentiOcchialiSX LentineScheda ListiniSconto " &
+        "ListiniV MCTOverGlobeTemp MCTOverTouchTemp MIAMIecr3iTemp Magazzino Manuale Materiale Merce MerceOrdinata MercePrenotata MicrelecM110Temp " &
+        "MicrelecMi310Temp Misura Montature Movimenti Nettuna3000Temp Nettuna300Temp Nettuna600Temp Nettuna7000Temp Nettuna7000pTemp Nettuna700Temp " &
+        "NettunaJetTemp Novità OC_Allegati OC_Anamnesi OC_Campo_Visivo OC_Cover_Test OC_Cover_Test2 OC_Curva_tonometrica OC_Esame_Obiettivo " &
+        "OC_Gonioscopia OC_Lang_II OC_Motilità_Oculo_Estrinseca OC_Note_Ortottica OC_OCT OC_Opzioni OC_Ortottica OC_Pachimetria OC_Patologie " &
+        "OC_PreCompilati OC_Prescrizione OC_Punto_Prossimo_Convergenza OC_Refrazione OC_Test_Hess_Lancaster OC_Test_Ishihara OC_Timbro OC_Topografia " &
+        "Occhiali OfferteVolantini Operazioni OpzioniCassa OpzioniIva Ordinazioni Pagamento PartitaDoppia PdA PermessoListini Preventivi PrimaVolta " &
+        "Privacy ProvaLAC1 ProvaLAC2 ProvaLAC3 ProvaLAC4 ProvaLAC5 ProvaLAC6 RCHGlobeTemp RCHTILLTemp RagContiPD Rappresentanti ReteOnLine " &
+        "RicevuteFiscali SMTP Scadenzario Scheda21Punti SetPointFidelity SistemaTSCassa SistemaTSEsito SistemaTSGestione SistemaTSOpzioni " &
+        "SistemaTSPagamentoAnticipato SistemaTSRimborso SistemaTSXMLEsportato SistemaTSdati SottoRagContiPD StatCli Statistica StoricoListaVendite " &
+        "StoricoListaVenditeVariazione StoricoTempChicago3i StoricoTempCorisTechzero5 StoricoTempDitronMI320EJ StoricoTempDitronNesso " &
+        "StoricoTempDitronProgress StoricoTempDitronQuadra StoricoTempDitronRS40EJ StoricoTempHondaRCH StoricoTempKUBEF StoricoTempMCTOverGlobe " &
+        "StoricoTempMCTOverTouch StoricoTempMIAMIecr3i StoricoTempMicrelecM110 StoricoTempMicrelecMi310 StoricoTempNettuna250 StoricoTempNettuna300 " &
+        "StoricoTempNettuna3000 StoricoTempNettuna600 StoricoTempNettuna700 StoricoTempNettuna7000 StoricoTempNettuna7000p StoricoTempNettunaJet " &
+        "StoricoTempPazzaglia StoricoTempRCHGlobe StoricoTempRCHTILL StoricoTempScontriniXLS StoricoTempSystemConnectionEleganceP8v " &
+        "StoricoTempWINCORNIXDORFLINK StoricoTempXMLMultiplo SystemConnectionEleganceP8vTemp TABAGG TABNumeroAssistenza TABNumeroV TORVALIOOpzioni " &
+        "TabCodaCaricoCodBar TabCodaStampaCodBar TabFix2 TabPrivacy Table01 Table02 Table03 Table03RF Table04 Table07 Table08 Table09 Table19 " &
+        "Table20 TessereFidelity TipologieMerce Utente Utente2 VerificaControlloElenchi VerificaInventarioBase VerificaInventarioControllo " &
+        "VerificaInventarioElenchi Visite VolantiniTot XMLMultiploTemp iPdA"
+
+    <Test>
+    Public Sub AggiornaDBCreaLeTabelleEUnSecondoGiroNonCambiaNulla()
+        Dim sorgenti As String = Path.Combine(Application.StartupPath, "..", "..", "..", "..", "002_Standard", "src")
+        For Each db As String In {"Database", "Upgrade"}
+            File.Delete(Path.Combine(Application.StartupPath, db & ".mdb"))
+            Sqlite(db & ".mdb", ".read '" & Path.GetFullPath(Path.Combine(sorgenti, db & ".sql")) & "'")
+        Next
+        File.Delete(Path.Combine(Application.StartupPath, "Error.log"))
+        Dim messaggi As New List(Of String)
+        Dim timer As New Timer With {.Interval = 100}
+        AddHandler timer.Tick, Sub() ChiudiMessaggi(messaggi)
+        timer.Start()
+
+        Dim colonne As String = "SELECT m.name || '.' || p.name FROM sqlite_master m JOIN pragma_table_info(m.name) p WHERE m.type = 'table' ORDER BY m.name, p.cid"
+        Dim primo, secondo As String
+        Using form As New Standard.Principale()
+            Dim casella As TextBox = GetType(Standard.Principale).GetProperty("TextBox5", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(form)
+            casella.Text = Application.StartupPath & "\Database.mdb"
+            form.AggiornaDB()
+            primo = Sqlite("Database.mdb", colonne)
+            form.AggiornaDB()
+            secondo = Sqlite("Database.mdb", colonne)
+        End Using
+        timer.Stop()
+
+        Assert.IsEmpty(messaggi, "message boxes")
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+        Dim presenti As New HashSet(Of String)(primo.Split(ChrW(10)).Select(Function(riga) riga.Split("."c)(0)), StringComparer.OrdinalIgnoreCase)
+        Assert.IsEmpty(Tabelle.Split(" "c).Where(Function(t) Not presenti.Contains(t)), "missing tables")
+        Assert.AreEqual(primo, secondo)
+    End Sub
+
+    ' A message box shown meanwhile is recorded and closed.
+    Private Shared Sub ChiudiMessaggi(ByVal messaggi As List(Of String))
+        For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
+            If f.GetType().Name = "MessageBoxForm" Then
+                Dim testo As FieldInfo = f.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
+                messaggi.Add(If(testo Is Nothing, f.Text, testo.GetValue(f)))
+                f.Close()
+            End If
+        Next
+    End Sub
+
+    Private Shared Function Sqlite(ByVal db As String, ByVal comando As String) As String
+        Dim info As New ProcessStartInfo("sqlite3", """" & Path.Combine(Application.StartupPath, db) & """ """ & comando & """") With {
+            .UseShellExecute = False, .RedirectStandardOutput = True, .StandardOutputEncoding = Encoding.UTF8}
+        Using p As Process = Process.Start(info)
+            Sqlite = p.StandardOutput.ReadToEnd().Trim()
+            p.WaitForExit()
+            Assert.AreEqual(0, p.ExitCode, comando)
+        End Using
+    End Function
+
+End Class
