@@ -354,9 +354,10 @@ Partial Public Class FatturePA
             Dim ObjAtt As New MailAttachment(Allegato)
             objMail.Attachments.Add(ObjAtt)
 
-            ' SmtpServer is shared for the whole process, so this host:port also applies to any
-            ' later SmtpMail.Send.
-            SmtpMail.SmtpServer = TextBox347.Text & ":" & TextBox348.Text
+            ' SmtpServer is shared for the whole process, so this host also applies to any later
+            ' SmtpMail.Send. The port comes from the smtpserverport field above (Mono takes no
+            ' host:port here).
+            SmtpMail.SmtpServer = TextBox347.Text
             SmtpMail.Send(objMail)
 
             Return True
