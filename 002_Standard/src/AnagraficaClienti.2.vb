@@ -7,7 +7,7 @@ Partial Public Class AnagraficaClienti
 
     Dim paginaIstruzioni As Integer 'Contatore per le pagine di print
     Dim Apertura As Integer
-    Dim objConnection As OleDb.OleDbConnection 'Connessione al Database
+    Dim objConnection As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Principale.TextBox5.Text & ";Persist Security Info=False") 'Connessione al Database
 
     Friend WithEvents Button2 As System.Windows.Forms.Button
     Friend WithEvents Button3 As System.Windows.Forms.Button

@@ -19,7 +19,7 @@ Partial Public Class AnagraficaOculista
   Friend WithEvents Panel5 As System.Windows.Forms.Panel
   Friend WithEvents CheckBoxPrivacyB As System.Windows.Forms.CheckBox
   Dim AperturaCliente As Integer
-  Dim objConnection As OleDbConnection
+  Dim objConnection As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Principale.TextBox5.Text & ";Persist Security Info=False")
   Friend WithEvents Button2 As System.Windows.Forms.Button
   Friend WithEvents Button3 As System.Windows.Forms.Button
   Friend WithEvents DataGridView1 As System.Windows.Forms.DataGridView

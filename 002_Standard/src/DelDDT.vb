@@ -7,7 +7,7 @@ Partial Public Class DelDDT
     ''' Shared by every filler on this form. It must be set before the form loads, because the shown
     ''' code only opens and closes it.
     ''' </summary>
-    Dim objConnection As OleDbConnection
+    Dim objConnection As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Principale.TextBox5.Text & ";Persist Security Info=False")
 
     ''' <summary>
     ''' Supplier IDs in the same order as the items of ComboBox8, so CLIENTE(i) is the ID of the

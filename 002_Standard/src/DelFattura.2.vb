@@ -4,7 +4,7 @@ Imports System.Drawing.Printing
 Partial Public Class DelFattura
     Inherits System.Windows.Forms.Form
 
-    Private objConnection As OleDbConnection
+    Private objConnection As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Principale.TextBox5.Text & ";Persist Security Info=False")
     Private CLIENTE() As Integer
     Dim NumeroRighe As Integer
     Private STARTC As Integer

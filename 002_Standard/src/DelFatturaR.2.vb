@@ -6,7 +6,7 @@ Imports System.IO
 Partial Public Class DelFatturaR
     Inherits System.Windows.Forms.Form
 
-    Dim objConnection As System.Data.OleDb.OleDbConnection
+    Dim objConnection As New System.Data.OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Principale.TextBox5.Text & ";Persist Security Info=False")
     Dim CLIENTE() As Integer
     Dim NumeroRighe As Integer
     Dim STARTC As Integer

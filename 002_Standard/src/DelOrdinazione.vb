@@ -25,7 +25,7 @@ Partial Public Class DelOrdinazione
     Friend WithEvents PictureBox6 As System.Windows.Forms.PictureBox
     Friend WithEvents PictureBox5 As System.Windows.Forms.PictureBox
     Friend WithEvents PictureBox4 As System.Windows.Forms.PictureBox
-    Private objConnection As OleDbConnection
+    Private objConnection As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Principale.TextBox5.Text & ";Persist Security Info=False")
     Private CLIENTE() As Integer
     Private ARTIVA
     Private FIVA1, FIVA2, FIVA3, FIVA4 As Integer

@@ -5,7 +5,7 @@ Imports MySql.Data.MySqlClient
 Partial Public Class DelPreventivo
     Inherits System.Windows.Forms.Form
 
-    Dim objConnection As System.Data.OleDb.OleDbConnection
+    Dim objConnection As New System.Data.OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Principale.TextBox5.Text & ";Persist Security Info=False")
     Dim ARTIVA
 
     Friend WithEvents Label18 As System.Windows.Forms.Label

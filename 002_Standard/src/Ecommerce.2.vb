@@ -5,7 +5,7 @@ Imports System.IO
 Partial Public Class ecommerce
     Inherits System.Windows.Forms.Form
 
-    Dim objConnection As OleDbConnection
+    Dim objConnection As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Principale.TextBox5.Text & ";Persist Security Info=False")
     Dim Connessione As Boolean
 
     Friend WithEvents ComboBoxNomeMag As System.Windows.Forms.ComboBox

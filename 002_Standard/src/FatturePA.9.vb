@@ -1,7 +1,7 @@
 Partial Public Class FatturePA
     Inherits System.Windows.Forms.Form
 
-    Dim objConnection As System.Data.OleDb.OleDbConnection
+    Dim objConnection As New System.Data.OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Principale.TextBox5.Text & ";Persist Security Info=False")
     Dim objConnectionFTPA As New System.Data.OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Application.StartupPath & "\FTPADB.mdb;Persist Security Info=False")
     Dim DatiGeneraliNum As Integer = 0
     Dim UNO As Integer = 0

@@ -38,7 +38,7 @@ Partial Public Class FatturePAFast
     Friend WithEvents Button18 As System.Windows.Forms.Button
     Friend WithEvents ComboBox10 As System.Windows.Forms.ComboBox
 
-    Dim objConnection As System.Data.OleDb.OleDbConnection
+    Dim objConnection As New System.Data.OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Principale.TextBox5.Text & ";Persist Security Info=False")
     Dim objConnectionFTPA As System.Data.OleDb.OleDbConnection
     Public WithEvents TCP00 As WebClient
     Public WithEvents TCP00A As WebClient

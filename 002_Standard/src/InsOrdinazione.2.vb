@@ -8,7 +8,7 @@ Imports System.Drawing.Printing
 Partial Public Class InsOrdinazione
     Inherits System.Windows.Forms.Form
 
-    Dim objConnection As OleDbConnection
+    Dim objConnection As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Principale.TextBox5.Text & ";Persist Security Info=False")
 
     Private Sub riempicomboclienti()
         On Error GoTo Err_

@@ -7,7 +7,7 @@ Imports System.ComponentModel
 Partial Public Class InsRicevutaFiscale
     Inherits System.Windows.Forms.Form
 
-    Private objConnection As OleDbConnection
+    Private objConnection As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Principale.TextBox5.Text & ";Persist Security Info=False")
     Private CLIENTE() As Integer
     Private NumeroRighe As Integer
     Private STARTC As Integer

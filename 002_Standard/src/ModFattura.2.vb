@@ -20,7 +20,7 @@ Partial Public Class ModFattura
     Friend WithEvents TextBox7 As System.Windows.Forms.TextBox
     Friend WithEvents TextBox5 As System.Windows.Forms.TextBox
 
-    Private objConnection As System.Data.OleDb.OleDbConnection
+    Private objConnection As New System.Data.OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Principale.TextBox5.Text & ";Persist Security Info=False")
     Private CLIENTE() As Integer
     Private NumeroRighe As Integer
     Private NumPagParziale As Integer

@@ -40,7 +40,7 @@ Partial Public Class ModRicevutaFiscale
     Friend WithEvents Button14 As System.Windows.Forms.Button
     Friend WithEvents ComboBox10 As System.Windows.Forms.ComboBox
 
-    Private objConnection As OleDbConnection
+    Private objConnection As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Principale.TextBox5.Text & ";Persist Security Info=False")
     Dim FIVA1 As Integer, FIVA2 As Integer, FIVA3 As Integer, FIVA4 As Integer
 
     Private Sub InsFattura_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load

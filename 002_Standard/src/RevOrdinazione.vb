@@ -47,7 +47,7 @@ Partial Public Class RevOrdinazione
     Friend WithEvents Label33 As System.Windows.Forms.Label
     Friend WithEvents NumericUpDown1 As System.Windows.Forms.NumericUpDown
 
-    Dim objConnection As OleDbConnection
+    Dim objConnection As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Principale.TextBox5.Text & ";Persist Security Info=False")
 
     Private ARTIVA As Object, FIVA1, FIVA2, FIVA3, FIVA4 As Integer
 

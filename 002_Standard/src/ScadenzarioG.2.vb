@@ -3,7 +3,7 @@ Imports System.IO
 Partial Public Class ScadenzarioG
     Inherits System.Windows.Forms.Form
 
-    Private objConnection As OleDb.OleDbConnection
+    Private objConnection As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Principale.TextBox5.Text & ";Persist Security Info=False")
     Private IDappuntamento As Integer
     ''' <summary>
     ''' Customer IDs, indexed by ComboBox5.SelectedIndex. The order must match the combo items.

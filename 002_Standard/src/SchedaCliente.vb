@@ -283,7 +283,7 @@ Partial Public Class SchedaCliente
     ''' they are not WithEvents their StateChange and InfoMessage events cannot be handled through
     ''' Handles clauses. Calling Open or Close on one that is still Nothing throws.
     ''' </summary>
-    Dim objConnection As System.Data.OleDb.OleDbConnection
+    Dim objConnection As New System.Data.OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Principale.TextBox5.Text & ";Persist Security Info=False")
     Dim objConnection2 As System.Data.OleDb.OleDbConnection
     ''' <summary>
     ''' The record identifiers and flags below also start at 0 on every new instance of the form.

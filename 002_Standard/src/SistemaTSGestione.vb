@@ -5,7 +5,7 @@ Imports MySql.Data.MySqlClient
 Partial Public Class SistemaTSGestione
     Inherits System.Windows.Forms.Form
 
-    Dim objConnection As OleDbConnection
+    Dim objConnection As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Principale.TextBox5.Text & ";Persist Security Info=False")
 
     'DATI DEL SISTEMA
     Dim UsernameP As String

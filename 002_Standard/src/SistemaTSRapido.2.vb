@@ -11,7 +11,7 @@ Partial Public Class SistemaTSRapido
     Inherits System.Windows.Forms.Form
 
 #Region "Variabili"
-    Dim objConnection As System.Data.OleDb.OleDbConnection
+    Dim objConnection As New System.Data.OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Principale.TextBox5.Text & ";Persist Security Info=False")
 
     Dim CodRegione As String
     Dim CodASL As String

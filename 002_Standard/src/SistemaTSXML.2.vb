@@ -3,7 +3,7 @@ Imports MySql.Data.MySqlClient
 Partial Public Class SistemaTSXML
     Inherits System.Windows.Forms.Form
 
-    Dim objConnection As OleDb.OleDbConnection
+    Dim objConnection As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Principale.TextBox5.Text & ";Persist Security Info=False")
     Dim InviaDaXML As String = ""
 
     Dim UsernameP, PasswordP, PinCodeP As String, CodRegione, CodASL, CodSSA, CodFiscP, PivaP As String

@@ -6,7 +6,7 @@ Imports System.Data.SqlClient
 Partial Public Class Stampabusta
     Inherits System.Windows.Forms.Form
 
-    Dim objConnection As OleDbConnection
+    Dim objConnection As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Principale.TextBox5.Text & ";Persist Security Info=False")
     ''' <summary>
     ''' Parallel to ComboBox1's items: CLIENTE(I) holds the Anagrafica ID of list entry I, because
     ''' the list shows only names.

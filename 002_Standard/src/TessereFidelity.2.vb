@@ -3,7 +3,7 @@ Imports System.Data.OleDb
 Partial Public Class TessereFidelity
     Inherits System.Windows.Forms.Form
 
-    Dim objConnection As OleDbConnection
+    Dim objConnection As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Principale.TextBox5.Text & ";Persist Security Info=False")
     Dim NUMEROCARTA As String
 
 #Region "Inizializza"

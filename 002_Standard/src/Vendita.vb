@@ -60,7 +60,7 @@ Partial Public Class Vendita
 
 
 #Region "DECLARATION"
-    Dim objConnection As OleDbConnection
+    Dim objConnection As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Principale.TextBox5.Text & ";Persist Security Info=False")
     Public WithEvents TCP00 As WebClient
 
     Dim MAGAZZINO() As Integer

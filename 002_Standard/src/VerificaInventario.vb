@@ -38,7 +38,7 @@ Partial Public Class VerificaInventario
     Friend WithEvents PictureBox5 As System.Windows.Forms.PictureBox
     Friend WithEvents PictureBox6 As System.Windows.Forms.PictureBox
 
-    Dim objConnection As OleDbConnection
+    Dim objConnection As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Principale.TextBox5.Text & ";Persist Security Info=False")
     Dim ElencoInventari(,) As String
     Dim ElencoControlli(,) As String
     Private Sub VerificaInventario_Load(sender As Object, e As EventArgs)

@@ -3,7 +3,7 @@ Imports System.IO
 Partial Public Class VisualFatturaR
     Inherits System.Windows.Forms.Form
 
-    Dim objConnection As OleDbConnection
+    Dim objConnection As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Principale.TextBox5.Text & ";Persist Security Info=False")
     Dim ARTIVA As Object
 
     Friend WithEvents TextBox7 As System.Windows.Forms.TextBox

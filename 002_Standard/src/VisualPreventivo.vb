@@ -39,7 +39,7 @@ Partial Public Class VisualPreventivo
     Friend WithEvents Column13 As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents Column14 As System.Windows.Forms.DataGridViewTextBoxColumn
 
-    Private objConnection As OleDbConnection
+    Private objConnection As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Principale.TextBox5.Text & ";Persist Security Info=False")
     Dim CLIENTE() As Integer
     Dim ARTIVA As Object
     Dim FIVA1, FIVA2, FIVA3, FIVA4 As Integer

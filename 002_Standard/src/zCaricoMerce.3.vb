@@ -4,7 +4,7 @@ Imports MySql.Data.MySqlClient
 Partial Public Class zCaricoMerce
     Inherits System.Windows.Forms.Form
 
-    Dim objConnection As MySqlConnection
+    Dim objConnection As New MySqlConnection("Data Source=" & Principale.TextBoxiIndirizzo.Text & ";Database=" & Principale.TextBoxiDatabase.Text & ";User=" & Principale.TextBoxiUser.Text & ";Password=" & Principale.TextBoxiPassword.Text & ";Connect Timeout=30;")
     Dim StatoInternet As Integer
     Dim Connessione As Boolean
     Dim IDRete As String

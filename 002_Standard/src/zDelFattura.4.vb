@@ -2,7 +2,7 @@ Imports MySql.Data.MySqlClient
 
 Partial Public Class zDelFattura
     Inherits System.Windows.Forms.Form
-    Dim objConnection As MySql.Data.MySqlClient.MySqlConnection
+    Dim objConnection As New MySql.Data.MySqlClient.MySqlConnection("Data Source=" & Principale.TextBoxiIndirizzo.Text & ";Database=" & Principale.TextBoxiDatabase.Text & ";User=" & Principale.TextBoxiUser.Text & ";Password=" & Principale.TextBoxiPassword.Text & ";Connect Timeout=30;")
     ''' <summary>
     ''' Starts as Nothing, which compares equal to 0. inserisciriga sets it to 1 when an exempt line
     ''' is added.

@@ -43,7 +43,7 @@ Partial Public Class zDelOrdinazione
     ''' Shared by every filler on this form. It must be assigned before the form loads. Each filler
     ''' opens it only when Closed and closes it again when done, so the next filler reopens it.
     ''' </summary>
-    Dim objConnection As MySql.Data.MySqlClient.MySqlConnection
+    Dim objConnection As New MySql.Data.MySqlClient.MySqlConnection("Data Source=" & Principale.TextBoxiIndirizzo.Text & ";Database=" & Principale.TextBoxiDatabase.Text & ";User=" & Principale.TextBoxiUser.Text & ";Password=" & Principale.TextBoxiPassword.Text & ";Connect Timeout=30;")
     Dim CLIENTE() As Integer, ARTIVA
     ''' <summary>
     ''' These hold the four VAT rates as whole numbers, converted from the rate texts passed to

@@ -11,7 +11,7 @@ Partial Public Class zDelPreventivo
     ''' Opened only when closed by the loaders below, and closed again at the end of a load that
     ''' runs without error.
     ''' </summary>
-    Dim objConnection As MySql.Data.MySqlClient.MySqlConnection
+    Dim objConnection As New MySql.Data.MySqlClient.MySqlConnection("Data Source=" & Principale.TextBoxiIndirizzo.Text & ";Database=" & Principale.TextBoxiDatabase.Text & ";User=" & Principale.TextBoxiUser.Text & ";Password=" & Principale.TextBoxiPassword.Text & ";Connect Timeout=30;")
     Dim objConnectionbis As New MySql.Data.MySqlClient.MySqlConnection("Data Source=" & Principale.TextBoxiIndirizzo.Text & ";Database=" & Principale.TextBoxiDatabase.Text & ";User=" & Principale.TextBoxiUser.Text & ";Password=" & Principale.TextBoxiPassword.Text & ";Connect Timeout=30;")
     ''' <summary>
     ''' Stays Nothing until a line with VAT "0" is added. Nothing compares equal to 0, so the

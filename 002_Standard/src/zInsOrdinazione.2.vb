@@ -3,7 +3,7 @@ Imports MySql.Data.MySqlClient
 Partial Public Class zInsOrdinazione
     Inherits System.Windows.Forms.Form
 
-    Private objConnection As MySqlConnection
+    Private objConnection As New MySqlConnection("Data Source=" & Principale.TextBoxiIndirizzo.Text & ";Database=" & Principale.TextBoxiDatabase.Text & ";User=" & Principale.TextBoxiUser.Text & ";Password=" & Principale.TextBoxiPassword.Text & ";Connect Timeout=30;")
     Private CLIENTE() As Integer
     Private NumeroRighe As Integer
     Private NumPagine As Integer

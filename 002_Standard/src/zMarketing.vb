@@ -38,7 +38,7 @@ Partial Public Class zMarketing
     ''' Every query on this form uses this connection. Each routine opens it only when it is closed
     ''' and leaves it open afterwards.
     ''' </summary>
-    Dim objConnection As MySqlConnection
+    Dim objConnection As New MySqlConnection("Data Source=" & Principale.TextBoxiIndirizzo.Text & ";Database=" & Principale.TextBoxiDatabase.Text & ";User=" & Principale.TextBoxiUser.Text & ";Password=" & Principale.TextBoxiPassword.Text & ";Connect Timeout=30;")
 
     Private Sub Marketing_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 

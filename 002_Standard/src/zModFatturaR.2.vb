@@ -4,7 +4,7 @@ Imports MySql.Data.MySqlClient
 Partial Public Class zModFatturaR
     Inherits System.Windows.Forms.Form
 
-    Dim objConnection As MySqlConnection
+    Dim objConnection As New MySqlConnection("Data Source=" & Principale.TextBoxiIndirizzo.Text & ";Database=" & Principale.TextBoxiDatabase.Text & ";User=" & Principale.TextBoxiUser.Text & ";Password=" & Principale.TextBoxiPassword.Text & ";Connect Timeout=30;")
     Dim objConnectionbis As MySqlConnection
     ''' <summary>
     ''' Entry i holds the supplier ID shown at position i of ComboBox8, so both must be filled in

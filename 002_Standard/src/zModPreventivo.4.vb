@@ -4,7 +4,7 @@ Imports System.IO
 Partial Public Class zModPreventivo
     Inherits System.Windows.Forms.Form
 
-    Private objConnection As MySqlConnection
+    Private objConnection As New MySqlConnection("Data Source=" & Principale.TextBoxiIndirizzo.Text & ";Database=" & Principale.TextBoxiDatabase.Text & ";User=" & Principale.TextBoxiUser.Text & ";Password=" & Principale.TextBoxiPassword.Text & ";Connect Timeout=30;")
     Private ARTIVA As Object
 
     Friend WithEvents Button2 As System.Windows.Forms.Button

@@ -8,7 +8,7 @@ Imports Excel = Microsoft.Office.Interop.Excel
 Partial Public Class zModRicevutaFiscale
     Inherits System.Windows.Forms.Form
 
-    Dim objConnection As MySqlConnection
+    Dim objConnection As New MySqlConnection("Data Source=" & Principale.TextBoxiIndirizzo.Text & ";Database=" & Principale.TextBoxiDatabase.Text & ";User=" & Principale.TextBoxiUser.Text & ";Password=" & Principale.TextBoxiPassword.Text & ";Connect Timeout=30;")
     Dim ARTIVA As Object
 
     Friend WithEvents Button2 As System.Windows.Forms.Button

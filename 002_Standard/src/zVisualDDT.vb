@@ -38,7 +38,7 @@ Partial Public Class zVisualDDT
     Friend WithEvents Button2 As System.Windows.Forms.Button
     Friend WithEvents TextBox24 As System.Windows.Forms.TextBox
 
-    Private objConnection As MySqlConnection
+    Private objConnection As New MySqlConnection("Data Source=" & Principale.TextBoxiIndirizzo.Text & ";Database=" & Principale.TextBoxiDatabase.Text & ";User=" & Principale.TextBoxiUser.Text & ";Password=" & Principale.TextBoxiPassword.Text & ";Connect Timeout=30;")
     Private FIVA1 As Integer
     Private FIVA2 As Integer
     Private FIVA3 As Integer

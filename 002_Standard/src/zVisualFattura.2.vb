@@ -22,7 +22,7 @@ Partial Public Class zVisualFattura
     Friend WithEvents DataGridView1 As System.Windows.Forms.DataGridView
 
 #Region "Dichiarazioni"
-    Dim objConnection As MySqlConnection
+    Dim objConnection As New MySqlConnection("Data Source=" & Principale.TextBoxiIndirizzo.Text & ";Database=" & Principale.TextBoxiDatabase.Text & ";User=" & Principale.TextBoxiUser.Text & ";Password=" & Principale.TextBoxiPassword.Text & ";Connect Timeout=30;")
 
 
     Dim CLIENTE() As Integer

@@ -25,7 +25,7 @@ Partial Public Class zVisualPreventivo
     ''' objConnection must already hold a MySqlConnection before Load runs. Each loader opens it
     ''' only if it is closed and closes it when it finishes.
     ''' </summary>
-    Dim objConnection As MySqlConnection
+    Dim objConnection As New MySqlConnection("Data Source=" & Principale.TextBoxiIndirizzo.Text & ";Database=" & Principale.TextBoxiDatabase.Text & ";User=" & Principale.TextBoxiUser.Text & ";Password=" & Principale.TextBoxiPassword.Text & ";Connect Timeout=30;")
     Dim CLIENTE() As Integer, ARTIVA As Object, FIVA1 As Integer, FIVA2 As Integer, FIVA3 As Integer, FIVA4 As Integer
     Friend WithEvents ComboBox8 As System.Windows.Forms.ComboBox
     Friend WithEvents ComboBox1 As System.Windows.Forms.ComboBox
