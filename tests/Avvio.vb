@@ -1,0 +1,134 @@
+Imports System.IO
+Imports System.Reflection
+Imports System.Text
+Imports NUnit.Framework
+
+' Two starts of the program on a fresh Database.mdb, as My.MyApplication starts it: the default Principale
+' is shown, so its Load (upgrade, demo check, users check, options) and then its Shown run. The maker's
+' servers can't be reached here, so the program takes its offline paths.
+<TestFixture>
+Public Class Avvio
+
+    <Test>
+    Public Sub PrimoAvvioChiedeLAmministratoreIlSecondoGiraInDemoEChiedeLAccesso()
+        For Each db As String In {"Database", "Upgrade", "FTPADB", "Prontuario"}
+            File.Delete(Path.Combine(Application.StartupPath, db & ".mdb"))
+            Sqlite(db & ".mdb", ".read '" & Path.GetFullPath(Path.Combine(Application.StartupPath, "..", "..", "..", "..", "002_Standard", "src", db & ".sql")) & "'")
+        Next
+        File.Delete(Path.Combine(Application.StartupPath, "Error.log"))
+        Dim messaggi As New List(Of String)
+        Dim timer As New Timer With {.Interval = 100}
+        AddHandler timer.Tick, Sub() RispondiMessaggi(messaggi)
+        timer.Start()
+        Try
+            ' First start: the install date and this machine's code are recorded, and the first user is asked for.
+            Dim principale As Form = Avvia()
+            Assert.AreEqual({"Per prima cosa inserire i dati dell'Utente Amministratore"}, messaggi.ToArray())
+            Assert.AreEqual("1|1", Sqlite("Database.mdb", "SELECT date(s.DataInstall) = date('now', 'localtime'), s.CodiceHD = h.CodiceHD AND s.CodiceHD <> '' FROM DatiSoftware s, DatiHardware h"))
+            Dim utente As Form = Modulo("InsUtente")
+            Assert.IsTrue(utente.Visible AndAlso utente.MdiParent Is principale, "InsUtente")
+            NuovoUtente(utente, "Mario", "prova1", "Amministratore")
+            ' With one active user the next start would log him in by itself: the administrator adds a second
+            ' one (Account Utente > Nuovo Utente), so the next start asks who logs in.
+            Premi(principale, "ToolStripMenuItem49")
+            NuovoUtente(Modulo("InsUtente"), "Luca", "luca22", "Dipendente")
+            Chiudi(principale)
+            Assert.AreEqual(2, messaggi.Count, String.Join(" / ", messaggi))
+            StringAssert.StartsWith("Dopo l'ultimo utilizzo del software non hai esportato il database.", messaggi(1))
+            Assert.AreEqual("Mario Amministratore SI|Luca Dipendente SI", Sqlite("Database.mdb", "SELECT Nome || ' ' || Ruolo || ' ' || Attivo FROM Utente ORDER BY ID").Replace(vbLf, "|"))
+
+            ' Second start: the program runs in demo and asks to log in.
+            messaggi.Clear()
+            principale = Avvia()
+            Assert.IsEmpty(messaggi)
+            Assert.AreEqual("1", Casella(principale, "TextBoxDEMO").Text)
+            Dim accesso As Form = Modulo("SelUtente")
+            Assert.IsTrue(accesso.Visible AndAlso accesso.MdiParent Is principale, "SelUtente")
+            Assert.IsFalse(CType(Casella(principale, "ClientiToolStripMenuItem"), ToolStripMenuItem).Enabled)
+            Casella(accesso, "UsernameTextBox").Text = "Mario"
+            Casella(accesso, "PasswordTextBox").Text = "prova1"
+            CType(Casella(accesso, "OK"), Button).PerformClick()
+            Attendi(Function() Not accesso.Visible)
+            Assert.AreEqual({"Benvenuto Mario"}, messaggi.ToArray())
+            Assert.AreEqual("Amministratore", Casella(principale, "TextBox1").Text)
+            Assert.AreEqual("Mario", Casella(principale, "TextBox6").Text)
+            Assert.IsTrue(CType(Casella(principale, "ClientiToolStripMenuItem"), ToolStripMenuItem).Enabled)
+            Chiudi(principale)
+        Finally
+            timer.Stop()
+            Dim forms As Object = GetType(Standard.Principale).Assembly.GetType("Standard.My.MyProject").GetProperty("Forms", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing)
+            forms.GetType().GetProperty("Principale").SetValue(forms, Nothing)
+        End Try
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+    End Sub
+
+    ' The main form as the program shows it, until its Shown has run (it sets TextBoxStep23 near its end, in one go).
+    Private Shared Function Avvia() As Form
+        Dim principale As Form = Modulo("Principale")
+        principale.Show()
+        Attendi(Function() Casella(principale, "TextBoxStep23").Text = "1")
+        Return principale
+    End Function
+
+    ' InsUtente filled in and saved (SALVA); it closes itself when the user is made.
+    Private Shared Sub NuovoUtente(ByVal form As Form, ByVal nome As String, ByVal password As String, ByVal ruolo As String)
+        Attendi(Function() form.Visible)
+        Casella(form, "TextBox1").Text = nome
+        Casella(form, "TextBox3").Text = password
+        Casella(form, "TextBox4").Text = password
+        Dim ruoli As ComboBox = Casella(form, "ComboBox1")
+        ruoli.SelectedIndex = ruoli.Items.IndexOf(ruolo)
+        CType(Casella(form, "Button1"), Button).PerformClick()
+        Attendi(Function() Not form.Visible)
+    End Sub
+
+    ' The program closed as its user closes it; the question about a backup copy is answered No.
+    Private Shared Sub Chiudi(ByVal principale As Form)
+        principale.Close()
+        Attendi(Function() principale.IsDisposed)
+    End Sub
+
+    Private Shared Sub Premi(ByVal form As Form, ByVal voce As String)
+        CType(Casella(form, voce), ToolStripMenuItem).PerformClick()
+    End Sub
+
+    Private Shared Sub Attendi(ByVal fatto As Func(Of Boolean))
+        For i As Integer = 1 To 3000
+            Application.DoEvents()
+            If fatto() Then Exit Sub
+            Threading.Thread.Sleep(20)
+        Next
+        Assert.Fail("timed out")
+    End Sub
+
+    ' A message box is recorded and answered: No to a question, OK to a notice.
+    Private Shared Sub RispondiMessaggi(ByVal messaggi As List(Of String))
+        For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
+            If f.GetType().Name = "MessageBoxForm" AndAlso f.Visible Then
+                Dim testo As String = f.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f)
+                messaggi.Add(testo)
+                f.DialogResult = If(testo.EndsWith("?"), DialogResult.No, DialogResult.OK)
+            End If
+        Next
+    End Sub
+
+    Private Shared Function Modulo(ByVal nome As String) As Form
+        Dim forms As Object = GetType(Standard.Principale).Assembly.GetType("Standard.My.MyProject").GetProperty("Forms", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing)
+        Return forms.GetType().GetProperty(nome).GetValue(forms)
+    End Function
+
+    Private Shared Function Casella(ByVal form As Form, ByVal nome As String) As Object
+        Return form.GetType().GetProperty(nome, BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic).GetValue(form)
+    End Function
+
+    Private Shared Function Sqlite(ByVal db As String, ByVal comando As String) As String
+        Dim info As New ProcessStartInfo("sqlite3", """" & Path.Combine(Application.StartupPath, db) & """ """ & comando & """") With {
+            .UseShellExecute = False, .RedirectStandardOutput = True, .StandardOutputEncoding = Encoding.UTF8}
+        Using p As Process = Process.Start(info)
+            Sqlite = p.StandardOutput.ReadToEnd().Trim()
+            p.WaitForExit()
+            Assert.AreEqual(0, p.ExitCode, comando)
+        End Using
+    End Function
+
+End Class
