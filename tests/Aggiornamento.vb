@@ -15,8 +15,8 @@ Public Class Aggiornamento
         ScriviTABAGG(url, nome)
 
         Using form As New LorviTia.Form1()
-            GetType(Form).GetMethod("OnLoad", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(form, New Object() {EventArgs.Empty})
-            Assert.AreEqual(nome, GetType(LorviTia.Form1).GetField("nomefile", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(form))
+            Solleva(form, "OnLoad")
+            Assert.AreEqual(nome, Casella(form, "nomefile"))
         End Using
     End Sub
 
@@ -72,14 +72,9 @@ Public Class Aggiornamento
     ' Starts the update as the button AGGIORNA does and waits for its BackgroundWorker.
     Private Shared Sub Aggiorna()
         Using form As New LorviTia.Form1()
-            GetType(Form).GetMethod("OnLoad", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(form, New Object() {EventArgs.Empty})
-            GetType(LorviTia.Form1).GetMethod("Button1_Click", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(form, New Object() {Nothing, EventArgs.Empty})
-            Dim lavoro As ComponentModel.BackgroundWorker = GetType(LorviTia.Form1).GetProperty("BackgroundWorker1", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(form)
-            For i As Integer = 1 To 600
-                If Not lavoro.IsBusy Then Exit For
-                Application.DoEvents()
-                Thread.Sleep(50)
-            Next
+            Solleva(form, "OnLoad")
+            Chiama(form, "Button1_Click")
+            AttendiLavoro(Casella(form, "BackgroundWorker1"), 600)
         End Using
     End Sub
 

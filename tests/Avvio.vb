@@ -1,6 +1,4 @@
 Imports System.IO
-Imports System.Reflection
-Imports System.Text
 Imports NUnit.Framework
 
 ' Two starts of the program on a fresh Database.mdb, as My.MyApplication starts it: the default Principale
@@ -12,14 +10,11 @@ Public Class Avvio
     <Test>
     Public Sub PrimoAvvioChiedeLAmministratoreIlSecondoGiraInDemoEChiedeLAccesso()
         For Each db As String In {"Database", "Upgrade", "FTPADB", "Prontuario"}
-            File.Delete(Path.Combine(Application.StartupPath, db & ".mdb"))
-            Sqlite(db & ".mdb", ".read '" & Path.GetFullPath(Path.Combine(Application.StartupPath, "..", "..", "..", "..", "002_Standard", "src", db & ".sql")) & "'")
+            CreaDatabase(db)
         Next
         File.Delete(Path.Combine(Application.StartupPath, "Error.log"))
         Dim messaggi As New List(Of String)
-        Dim timer As New Timer With {.Interval = 100}
-        AddHandler timer.Tick, Sub() RispondiMessaggi(messaggi)
-        timer.Start()
+        Dim timer As Timer = RispondiMessaggi(messaggi, DialogResult.No)
         Try
             ' First start: the install date and this machine's code are recorded, and the first user is asked for.
             Dim principale As Form = Avvia()
@@ -56,8 +51,7 @@ Public Class Avvio
             Chiudi(principale)
         Finally
             timer.Stop()
-            Dim forms As Object = GetType(Standard.Principale).Assembly.GetType("Standard.My.MyProject").GetProperty("Forms", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing)
-            forms.GetType().GetProperty("Principale").SetValue(forms, Nothing)
+            AzzeraModulo("Principale")
         End Try
         Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
     End Sub
@@ -91,44 +85,5 @@ Public Class Avvio
     Private Shared Sub Premi(ByVal form As Form, ByVal voce As String)
         CType(Casella(form, voce), ToolStripMenuItem).PerformClick()
     End Sub
-
-    Private Shared Sub Attendi(ByVal fatto As Func(Of Boolean))
-        For i As Integer = 1 To 3000
-            Application.DoEvents()
-            If fatto() Then Exit Sub
-            Threading.Thread.Sleep(20)
-        Next
-        Assert.Fail("timed out")
-    End Sub
-
-    ' A message box is recorded and answered: No to a question, OK to a notice.
-    Private Shared Sub RispondiMessaggi(ByVal messaggi As List(Of String))
-        For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
-            If f.GetType().Name = "MessageBoxForm" AndAlso f.Visible Then
-                Dim testo As String = f.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f)
-                messaggi.Add(testo)
-                f.DialogResult = If(testo.EndsWith("?"), DialogResult.No, DialogResult.OK)
-            End If
-        Next
-    End Sub
-
-    Private Shared Function Modulo(ByVal nome As String) As Form
-        Dim forms As Object = GetType(Standard.Principale).Assembly.GetType("Standard.My.MyProject").GetProperty("Forms", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing)
-        Return forms.GetType().GetProperty(nome).GetValue(forms)
-    End Function
-
-    Private Shared Function Casella(ByVal form As Form, ByVal nome As String) As Object
-        Return form.GetType().GetProperty(nome, BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic).GetValue(form)
-    End Function
-
-    Private Shared Function Sqlite(ByVal db As String, ByVal comando As String) As String
-        Dim info As New ProcessStartInfo("sqlite3", """" & Path.Combine(Application.StartupPath, db) & """ """ & comando & """") With {
-            .UseShellExecute = False, .RedirectStandardOutput = True, .StandardOutputEncoding = Encoding.UTF8}
-        Using p As Process = Process.Start(info)
-            Sqlite = p.StandardOutput.ReadToEnd().Trim()
-            p.WaitForExit()
-            Assert.AreEqual(0, p.ExitCode, comando)
-        End Using
-    End Function
 
 End Class

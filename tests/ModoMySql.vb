@@ -1,6 +1,5 @@
 Imports System.IO
 Imports System.Reflection
-Imports System.Text
 Imports MySql.Data.MySqlClient
 Imports NUnit.Framework
 
@@ -16,19 +15,13 @@ Public Class ModoMySql
 
     <Test>
     Public Sub ServerRemotoPassaAMySqlEzAnagraficaClientiLeggeMariaDB()
-        File.Delete(Path.Combine(Application.StartupPath, "Database.mdb"))
         File.Delete(Path.Combine(Application.StartupPath, "Error.log"))
         ' A fresh remote database from the shipped schema (the start script makes it again).
         Leggi("DROP DATABASE contabilita", "")
-        Using avvio As Process = Process.Start(New ProcessStartInfo(Path.GetFullPath(Path.Combine(Application.StartupPath, "..", "..", "..", "..", "stubs", "mariadb", "start"))) With {.UseShellExecute = False})
-            avvio.WaitForExit()
-            Assert.AreEqual(0, avvio.ExitCode, "stubs/mariadb/start")
-        End Using
-        Sqlite("Database.mdb", ".read '" & Path.GetFullPath(Path.Combine(Application.StartupPath, "..", "..", "..", "..", "002_Standard", "src", "Database.sql")) & "'")
+        EseguiStub("mariadb", "start")
+        CreaDatabase("Database")
         Dim messaggi As New List(Of String)
-        Dim timer As New Timer With {.Interval = 100}
-        AddHandler timer.Tick, Sub() RispondiMessaggi(messaggi)
-        timer.Start()
+        Dim timer As Timer = RispondiMessaggi(messaggi, DialogResult.Yes)
 
         Dim riga As DataGridViewRow
         Try
@@ -82,8 +75,7 @@ Public Class ModoMySql
         Finally
             timer.Stop()
             ' Later tests get a new default Principale, with the plain forms' flags.
-            Dim forms As Object = GetType(Standard.Principale).Assembly.GetType("Standard.My.MyProject").GetProperty("Forms", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing)
-            forms.GetType().GetProperty("Principale").SetValue(forms, Nothing)
+            AzzeraModulo("Principale")
         End Try
         Assert.IsNotNull(riga, "row in the grid")
         Assert.AreEqual("Mario", riga.Cells(3).Value)
@@ -91,41 +83,8 @@ Public Class ModoMySql
         Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
     End Sub
 
-    ' The form's default instance, opened as Principale opens it (MdiParent = Principale, Show). Principale
-    ' itself is not on screen (its start-up does not run here), so the child's Load and Shown, which the
-    ' screen would raise, are raised here.
-    Private Shared Function Apri(ByVal nome As String) As Form
-        Dim form As Form = Modulo(nome)
-        form.MdiParent = Modulo("Principale")
-        form.Show()
-        For Each evento As String In {"OnLoad", "OnShown"}
-            GetType(Form).GetMethod(evento, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(form, New Object() {EventArgs.Empty})
-        Next
-        Return form
-    End Function
-
-    Private Shared Function Modulo(ByVal nome As String) As Form
-        Dim forms As Object = GetType(Standard.Principale).Assembly.GetType("Standard.My.MyProject").GetProperty("Forms", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing)
-        Return forms.GetType().GetProperty(nome).GetValue(forms)
-    End Function
-
-    Private Shared Function Casella(ByVal form As Form, ByVal nome As String) As Control
-        Return form.GetType().GetProperty(nome, BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic).GetValue(form)
-    End Function
-
     Private Shared Sub Clic(ByVal form As Form, ByVal nome As String)
         GetType(Button).GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Casella(form, nome), New Object() {EventArgs.Empty})
-    End Sub
-
-    ' A message box is recorded and answered: Yes to a question, OK to a notice.
-    Private Shared Sub RispondiMessaggi(ByVal messaggi As List(Of String))
-        For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
-            If f.GetType().Name = "MessageBoxForm" AndAlso f.Visible Then
-                Dim testo As String = f.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f)
-                messaggi.Add(testo)
-                f.DialogResult = If(testo.EndsWith("?"), DialogResult.Yes, DialogResult.OK)
-            End If
-        Next
     End Sub
 
     Private Shared Function Leggi(ByVal sql As String, ByVal valore As String) As Integer
@@ -134,15 +93,6 @@ Public Class ModoMySql
             Dim cmd As New MySqlCommand(sql, cn)
             cmd.Parameters.AddWithValue("@valore", valore)
             Return CInt(If(cmd.ExecuteScalar(), 0))
-        End Using
-    End Function
-
-    Private Shared Function Sqlite(ByVal db As String, ByVal comando As String) As String
-        Dim info As New ProcessStartInfo("sqlite3", """" & Path.Combine(Application.StartupPath, db) & """ """ & comando & """") With {
-            .UseShellExecute = False, .RedirectStandardOutput = True, .StandardOutputEncoding = Encoding.UTF8}
-        Using p As Process = Process.Start(info)
-            Sqlite = p.StandardOutput.ReadToEnd().Trim()
-            p.WaitForExit()
         End Using
     End Function
 

@@ -1,6 +1,4 @@
 Imports System.IO
-Imports System.Reflection
-Imports System.Text
 Imports NUnit.Framework
 
 ' The start-up upgrade (Principale.AggiornaDB, as Principale_Load runs it) on the database files made
@@ -51,22 +49,17 @@ Public Class Schema
 
     <Test>
     Public Sub AggiornaDBCreaLeTabelleEUnSecondoGiroNonCambiaNulla()
-        Dim sorgenti As String = Path.Combine(Application.StartupPath, "..", "..", "..", "..", "002_Standard", "src")
         For Each db As String In {"Database", "Upgrade"}
-            File.Delete(Path.Combine(Application.StartupPath, db & ".mdb"))
-            Sqlite(db & ".mdb", ".read '" & Path.GetFullPath(Path.Combine(sorgenti, db & ".sql")) & "'")
+            CreaDatabase(db)
         Next
         File.Delete(Path.Combine(Application.StartupPath, "Error.log"))
         Dim messaggi As New List(Of String)
-        Dim timer As New Timer With {.Interval = 100}
-        AddHandler timer.Tick, Sub() ChiudiMessaggi(messaggi)
-        timer.Start()
+        Dim timer As Timer = RispondiMessaggi(messaggi, DialogResult.No)
 
         Dim colonne As String = "SELECT m.name || '.' || p.name FROM sqlite_master m JOIN pragma_table_info(m.name) p WHERE m.type = 'table' ORDER BY m.name, p.cid"
         Dim primo, secondo As String
         Using form As New Standard.Principale()
-            Dim casella As TextBox = GetType(Standard.Principale).GetProperty("TextBox5", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(form)
-            casella.Text = Application.StartupPath & "\Database.mdb"
+            Casella(form, "TextBox5").Text = Application.StartupPath & "\Database.mdb"
             form.AggiornaDB()
             primo = Sqlite("Database.mdb", colonne)
             form.AggiornaDB()
@@ -80,26 +73,5 @@ Public Class Schema
         Assert.IsEmpty(Tabelle.Split(" "c).Where(Function(t) Not presenti.Contains(t)), "missing tables")
         Assert.AreEqual(primo, secondo)
     End Sub
-
-    ' A message box shown meanwhile is recorded and closed.
-    Private Shared Sub ChiudiMessaggi(ByVal messaggi As List(Of String))
-        For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
-            If f.GetType().Name = "MessageBoxForm" Then
-                Dim testo As FieldInfo = f.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
-                messaggi.Add(If(testo Is Nothing, f.Text, testo.GetValue(f)))
-                f.Close()
-            End If
-        Next
-    End Sub
-
-    Private Shared Function Sqlite(ByVal db As String, ByVal comando As String) As String
-        Dim info As New ProcessStartInfo("sqlite3", """" & Path.Combine(Application.StartupPath, db) & """ """ & comando & """") With {
-            .UseShellExecute = False, .RedirectStandardOutput = True, .StandardOutputEncoding = Encoding.UTF8}
-        Using p As Process = Process.Start(info)
-            Sqlite = p.StandardOutput.ReadToEnd().Trim()
-            p.WaitForExit()
-            Assert.AreEqual(0, p.ExitCode, comando)
-        End Using
-    End Function
 
 End Class

@@ -1,5 +1,4 @@
 Imports System.IO
-Imports System.Reflection
 Imports System.Text
 Imports System.Threading
 Imports NUnit.Framework
@@ -14,16 +13,11 @@ Public Class Stampa
 
     <Test>
     Public Sub RubricaTelefonicaStampaUnPDF()
-        Dim radice As String = Path.GetFullPath(Path.Combine(Application.StartupPath, "..", "..", "..", ".."))
         Dim cartella As String = Path.Combine(Application.StartupPath, "Stampe")
         If Directory.Exists(cartella) Then Directory.Delete(cartella, True)
-        Using setup As Process = Process.Start(New ProcessStartInfo(Path.Combine(radice, "stubs", "print", "setup"), """" & cartella & """") With {.UseShellExecute = False})
-            setup.WaitForExit()
-            Assert.AreEqual(0, setup.ExitCode, "stubs/print/setup")
-        End Using
-        File.Delete(Path.Combine(Application.StartupPath, "Database.mdb"))
-        Sqlite(".read '" & Path.Combine(radice, "002_Standard", "src", "Database.sql") & "'")
-        Sqlite("INSERT INTO Anagrafica (RagioneSociale,Cognome,Nome,Tel1,Mail1) VALUES ('','Rossi','Mario','0123456','mario@example.org')")
+        EseguiStub("print", "setup", """" & cartella & """")
+        CreaDatabase("Database")
+        Sqlite("Database.mdb", "INSERT INTO Anagrafica (RagioneSociale,Cognome,Nome,Tel1,Mail1) VALUES ('','Rossi','Mario','0123456','mario@example.org')")
         Dim principale As Form = Modulo("Principale")
         Casella(principale, "TextBox5").Text = Application.StartupPath & "\Database.mdb"
 
@@ -60,28 +54,5 @@ Public Class Stampa
         Thread.Sleep(500)
         Assert.AreEqual("%PDF", Encoding.ASCII.GetString(File.ReadAllBytes(pdf(0)), 0, 4))
     End Sub
-
-    Private Shared Function Modulo(ByVal nome As String) As Form
-        Dim forms As Object = GetType(Standard.Principale).Assembly.GetType("Standard.My.MyProject").GetProperty("Forms", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing)
-        Return forms.GetType().GetProperty(nome).GetValue(forms)
-    End Function
-
-    Private Shared Function Casella(ByVal form As Form, ByVal nome As String) As Control
-        Return form.GetType().GetProperty(nome, BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic).GetValue(form)
-    End Function
-
-    Private Shared Sub Chiama(ByVal form As Form, ByVal nome As String)
-        form.GetType().GetMethod(nome, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(form, New Object() {Nothing, EventArgs.Empty})
-    End Sub
-
-    Private Shared Function Sqlite(ByVal comando As String) As String
-        Dim info As New ProcessStartInfo("sqlite3", """" & Path.Combine(Application.StartupPath, "Database.mdb") & """ """ & comando & """") With {
-            .UseShellExecute = False, .RedirectStandardOutput = True, .StandardOutputEncoding = Encoding.UTF8}
-        Using p As Process = Process.Start(info)
-            Sqlite = p.StandardOutput.ReadToEnd().Trim()
-            p.WaitForExit()
-            Assert.AreEqual(0, p.ExitCode, comando)
-        End Using
-    End Function
 
 End Class

@@ -1,0 +1,122 @@
+Imports System.ComponentModel
+Imports System.IO
+Imports System.Reflection
+Imports System.Text
+Imports NUnit.Framework
+
+' What the tests share to drive the programs: their default forms, controls and handlers reached by name,
+' the message boxes answered, the databases made from the schemas with sqlite3, the stand-ins' scripts.
+' The runner is started from the test output folder, so Application.StartupPath is that folder.
+Friend Module Programma
+
+    ' A folder or file of the source tree, above the test output folder (tests/bin/<configuration>/net48).
+    Function Radice(ByVal ParamArray parti As String()) As String
+        Return Path.GetFullPath(Path.Combine({Application.StartupPath, "..", "..", "..", ".."}.Concat(parti).ToArray()))
+    End Function
+
+    ' The program's default instance of a form (My.Forms), as the program's code reaches it.
+    Function Modulo(ByVal nome As String) As Form
+        Return Moduli().GetType().GetProperty(nome).GetValue(Moduli())
+    End Function
+
+    ' The default instance dropped: the next use makes a new one, as My.Forms does after a form is disposed.
+    Sub AzzeraModulo(ByVal nome As String)
+        Moduli().GetType().GetProperty(nome).SetValue(Moduli(), Nothing)
+    End Sub
+
+    Private Function Moduli() As Object
+        Return GetType(Standard.Principale).Assembly.GetType("Standard.My.MyProject").GetProperty("Forms", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing)
+    End Function
+
+    ' The form's default instance, opened as Principale opens it (MdiParent = Principale, Show). Principale
+    ' itself is not on screen (its start-up does not run here), so the child's Load and Shown, which the
+    ' screen would raise, are raised here.
+    Function Apri(ByVal nome As String) As Form
+        Dim form As Form = Modulo(nome)
+        form.MdiParent = Modulo("Principale")
+        form.Show()
+        Solleva(form, "OnLoad")
+        Solleva(form, "OnShown")
+        Return form
+    End Function
+
+    ' One of the form's events raised (OnLoad, OnShown), as the screen raises it.
+    Sub Solleva(ByVal form As Form, ByVal evento As String)
+        GetType(Form).GetMethod(evento, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(form, New Object() {EventArgs.Empty})
+    End Sub
+
+    ' A control, menu item, component or field of the form, by its name.
+    Function Casella(ByVal form As Form, ByVal nome As String) As Object
+        Dim proprieta As PropertyInfo = form.GetType().GetProperty(nome, BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic)
+        If proprieta Is Nothing Then Return form.GetType().GetField(nome, BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic).GetValue(form)
+        Return proprieta.GetValue(form)
+    End Function
+
+    ' A handler of the form (Button1_Click ...), called as its control calls it.
+    Sub Chiama(ByVal form As Form, ByVal nome As String)
+        form.GetType().GetMethod(nome, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(form, New Object() {Nothing, EventArgs.Empty})
+    End Sub
+
+    ' Pumps the forms' messages until fatto() holds; the test fails if it has not come in a minute.
+    Sub Attendi(ByVal fatto As Func(Of Boolean))
+        For i As Integer = 1 To 3000
+            Application.DoEvents()
+            If fatto() Then Exit Sub
+            Threading.Thread.Sleep(20)
+        Next
+        Assert.Fail("timed out")
+    End Sub
+
+    ' Pumps the forms' messages while the BackgroundWorker works, at most volte times 50 ms.
+    Sub AttendiLavoro(ByVal lavoro As BackgroundWorker, ByVal volte As Integer)
+        For i As Integer = 1 To volte
+            Application.DoEvents()
+            If Not lavoro.IsBusy Then Exit Sub
+            Threading.Thread.Sleep(50)
+        Next
+    End Sub
+
+    ' A timer, started, that every 100 ms records the message boxes shown in messaggi and answers them:
+    ' domanda to a question (its text ends in "?"), OK to a notice. The test stops it.
+    Function RispondiMessaggi(ByVal messaggi As List(Of String), ByVal domanda As DialogResult) As Timer
+        Dim timer As New Timer With {.Interval = 100}
+        AddHandler timer.Tick, Sub()
+                                   For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                                       If f.GetType().Name = "MessageBoxForm" AndAlso f.Visible Then
+                                           Dim campo As FieldInfo = f.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
+                                           Dim testo As String = If(campo Is Nothing, f.Text, campo.GetValue(f))
+                                           messaggi.Add(testo)
+                                           f.DialogResult = If(testo.EndsWith("?"), domanda, DialogResult.OK)
+                                       End If
+                                   Next
+                               End Sub
+        timer.Start()
+        Return timer
+    End Function
+
+    ' The database nome.mdb beside the program, made anew from nome.sql beside the sources.
+    Sub CreaDatabase(ByVal nome As String)
+        File.Delete(Path.Combine(Application.StartupPath, nome & ".mdb"))
+        Sqlite(nome & ".mdb", ".read '" & Radice("002_Standard", "src", nome & ".sql") & "'")
+    End Sub
+
+    ' sqlite3 run on the database db beside the program; its output, trimmed.
+    Function Sqlite(ByVal db As String, ByVal comando As String) As String
+        Dim info As New ProcessStartInfo("sqlite3", """" & Path.Combine(Application.StartupPath, db) & """ """ & comando & """") With {
+            .UseShellExecute = False, .RedirectStandardOutput = True, .StandardOutputEncoding = Encoding.UTF8}
+        Using p As Process = Process.Start(info)
+            Sqlite = p.StandardOutput.ReadToEnd().Trim()
+            p.WaitForExit()
+            Assert.AreEqual(0, p.ExitCode, comando)
+        End Using
+    End Function
+
+    ' A script of the stand-ins (stubs/cartella/script), run to its end; it must succeed.
+    Sub EseguiStub(ByVal cartella As String, ByVal script As String, Optional ByVal argomenti As String = "")
+        Using p As Process = Process.Start(New ProcessStartInfo(Radice("stubs", cartella, script), argomenti) With {.UseShellExecute = False})
+            p.WaitForExit()
+            Assert.AreEqual(0, p.ExitCode, "stubs/" & cartella & "/" & script)
+        End Using
+    End Sub
+
+End Module
