@@ -5,9 +5,7 @@ Imports NUnit.Framework
 
 ' The phone book's print (RubricaTelefonica, STAMPA) on the printer stand-in: CUPS with the cups-pdf
 ' printer as default (stubs/print/setup, run as root), so the job becomes a PDF in the folder given.
-' The form opens its print preview; the test presses the preview's print, as a user does. (Mono's
-' preview button does not print, so the test prints the previewed document, as the button does on
-' Windows.)
+' The form opens its print preview; the test presses the preview's print, as a user does.
 <TestFixture>
 Public Class Stampa
 
@@ -25,11 +23,12 @@ Public Class Stampa
         Dim timer As New System.Windows.Forms.Timer With {.Interval = 100}
         AddHandler timer.Tick, Sub()
                                    For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
-                                       If TypeOf f Is PrintPreviewDialog AndAlso f.Visible Then
-                                           Dim anteprima As PrintPreviewDialog = f
-                                           anteprime.Add(anteprima.Document.PrinterSettings.PrinterName)
-                                           anteprima.Document.Print()
-                                           anteprima.Close()
+                                       If f.GetType().Name = "PrintPreviewDialog" AndAlso f.Visible Then
+                                           ' The preview's own buttons, as a user presses them: Stampa, then Chiudi.
+                                           Dim pulsanti As ToolStripItemCollection = f.Controls.OfType(Of ToolStrip)().Single().Items
+                                           anteprime.Add(CallByName(f, "Document", CallType.Get).PrinterSettings.PrinterName)
+                                           pulsanti("Stampa").PerformClick()
+                                           pulsanti("Chiudi").PerformClick()
                                        End If
                                    Next
                                End Sub
