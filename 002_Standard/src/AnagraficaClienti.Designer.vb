@@ -801,6 +801,7 @@ Partial Class AnagraficaClienti
         'NumericUpDown1
         '
         Me.NumericUpDown1.Location = New System.Drawing.Point(912, 959)
+        Me.NumericUpDown1.Maximum = New Decimal(New Integer() {3000, 0, 0, 0})
         Me.NumericUpDown1.Name = "NumericUpDown1"
         Me.NumericUpDown1.Size = New System.Drawing.Size(140, 20)
         Me.NumericUpDown1.TabIndex = 906
@@ -808,6 +809,7 @@ Partial Class AnagraficaClienti
         'NumericUpDown2
         '
         Me.NumericUpDown2.Location = New System.Drawing.Point(1062, 959)
+        Me.NumericUpDown2.Maximum = New Decimal(New Integer() {3000, 0, 0, 0})
         Me.NumericUpDown2.Name = "NumericUpDown2"
         Me.NumericUpDown2.Size = New System.Drawing.Size(140, 20)
         Me.NumericUpDown2.TabIndex = 907
@@ -815,6 +817,7 @@ Partial Class AnagraficaClienti
         'NumericUpDown3
         '
         Me.NumericUpDown3.Location = New System.Drawing.Point(1212, 959)
+        Me.NumericUpDown3.Maximum = New Decimal(New Integer() {3000, 0, 0, 0})
         Me.NumericUpDown3.Name = "NumericUpDown3"
         Me.NumericUpDown3.Size = New System.Drawing.Size(140, 20)
         Me.NumericUpDown3.TabIndex = 908
@@ -822,6 +825,7 @@ Partial Class AnagraficaClienti
         'NumericUpDown4
         '
         Me.NumericUpDown4.Location = New System.Drawing.Point(12, 988)
+        Me.NumericUpDown4.Maximum = New Decimal(New Integer() {3000, 0, 0, 0})
         Me.NumericUpDown4.Name = "NumericUpDown4"
         Me.NumericUpDown4.Size = New System.Drawing.Size(140, 20)
         Me.NumericUpDown4.TabIndex = 909

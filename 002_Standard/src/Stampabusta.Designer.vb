@@ -329,6 +329,7 @@ Partial Class Stampabusta
         'NumericUpDown1
         '
         Me.NumericUpDown1.Location = New System.Drawing.Point(162, 97)
+        Me.NumericUpDown1.Maximum = New Decimal(New Integer() {3000, 0, 0, 0})
         Me.NumericUpDown1.Name = "NumericUpDown1"
         Me.NumericUpDown1.Size = New System.Drawing.Size(140, 20)
         Me.NumericUpDown1.TabIndex = 19

@@ -1,3 +1,4 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class zDelDDT
     Inherits System.Windows.Forms.Form
 
