@@ -862,6 +862,10 @@ CREATE TABLE [SMTP] (
   [SMTP] TEXT COLLATE NOCASE
 );
 
+-- Invoice numbers per year of the PA12/PR12 transmissions (DocFtPA & TipoTrasmissione), as DocFtPA.
+CREATE TABLE [DocFtPAPA12] ([ID] INTEGER PRIMARY KEY AUTOINCREMENT, [Numero] INTEGER, [Anno] INTEGER);
+CREATE TABLE [DocFtPAPR12] ([ID] INTEGER PRIMARY KEY AUTOINCREMENT, [Numero] INTEGER, [Anno] INTEGER);
+
 -- E-invoices of the 1.2 layout (FatturePAFast, VisualFattura, SistemaTSGestione): the same columns as
 -- FattureElettroniche and its IntestazioneSalvaDT and CorpoSalvaDatiBeniServiziDL tables (DL read at 0, 1, 6).
 CREATE TABLE [FattureElettronichePA12] ([ID] INTEGER PRIMARY KEY AUTOINCREMENT, [FattID] INTEGER, [Numero] INTEGER, [Anno] INTEGER, [Mese] INTEGER, [Giorno] INTEGER, [Numerazione] TEXT COLLATE NOCASE, [Generata] TEXT COLLATE NOCASE, [Firmata] TEXT COLLATE NOCASE, [Spedita] TEXT COLLATE NOCASE, [Archiviata] TEXT COLLATE NOCASE, [DOC] INTEGER, [ModChiaro] TEXT COLLATE NOCASE, [ModXML] TEXT COLLATE NOCASE, [NomeFile] TEXT COLLATE NOCASE, [FileFirmato] TEXT COLLATE NOCASE, [RifArchivio] TEXT COLLATE NOCASE, [DataUltimoControllo] INTEGER DEFAULT 100000000, [PdA] INTEGER DEFAULT 0);

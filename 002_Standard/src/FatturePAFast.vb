@@ -39,7 +39,7 @@ Partial Public Class FatturePAFast
     Friend WithEvents ComboBox10 As System.Windows.Forms.ComboBox
 
     Dim objConnection As New System.Data.OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Principale.TextBox5.Text & ";Persist Security Info=False")
-    Dim objConnectionFTPA As System.Data.OleDb.OleDbConnection
+    Dim objConnectionFTPA As New System.Data.OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Application.StartupPath & "\FTPADB.mdb;Persist Security Info=False")
     Public WithEvents TCP00 As WebClient
     Public WithEvents TCP00A As WebClient
     Dim AvvioCompleto As Integer
