@@ -55,35 +55,4 @@ Public Class Avvio
         End Try
         Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
     End Sub
-
-    ' The main form as the program shows it, until its Shown has run (it sets TextBoxStep23 near its end, in one go).
-    Private Shared Function Avvia() As Form
-        Dim principale As Form = Modulo("Principale")
-        principale.Show()
-        Attendi(Function() Casella(principale, "TextBoxStep23").Text = "1")
-        Return principale
-    End Function
-
-    ' InsUtente filled in and saved (SALVA); it closes itself when the user is made.
-    Private Shared Sub NuovoUtente(ByVal form As Form, ByVal nome As String, ByVal password As String, ByVal ruolo As String)
-        Attendi(Function() form.Visible)
-        Casella(form, "TextBox1").Text = nome
-        Casella(form, "TextBox3").Text = password
-        Casella(form, "TextBox4").Text = password
-        Dim ruoli As ComboBox = Casella(form, "ComboBox1")
-        ruoli.SelectedIndex = ruoli.Items.IndexOf(ruolo)
-        CType(Casella(form, "Button1"), Button).PerformClick()
-        Attendi(Function() Not form.Visible)
-    End Sub
-
-    ' The program closed as its user closes it; the question about a backup copy is answered No.
-    Private Shared Sub Chiudi(ByVal principale As Form)
-        principale.Close()
-        Attendi(Function() principale.IsDisposed)
-    End Sub
-
-    Private Shared Sub Premi(ByVal form As Form, ByVal voce As String)
-        CType(Casella(form, voce), ToolStripMenuItem).PerformClick()
-    End Sub
-
 End Class

@@ -1,13 +1,11 @@
 Imports System.IO
-Imports System.Reflection
 Imports MySql.Data.MySqlClient
 Imports NUnit.Framework
 
 ' The switch to the MySQL mode through Opzioni > Server Remoto (ServerRemoto), with Table19's iNet row
-' pointing at the MariaDB of the tests (127.0.0.1, contabilita, ottica/ottica), then a z form on it.
-' The forms are the program's default instances (My.Forms), as Principale opens them. Principale's
-' start-up is not run: the licence stays locked and the internet check stays "0" (the maker's site
-' and database fail here), so ATTIVA would refuse; MODIFICA is the way the code leaves.
+' pointing at the MariaDB of the tests (127.0.0.1, contabilita, ottica/ottica), then a z form on it,
+' opened from its menu item. The licence stays locked and the internet check stays "0" (the maker's
+' site and database fail here), so ATTIVA would refuse; MODIFICA is the way the code leaves.
 <TestFixture>
 Public Class ModoMySql
 
@@ -15,37 +13,12 @@ Public Class ModoMySql
 
     <Test>
     Public Sub ServerRemotoPassaAMySqlEzAnagraficaClientiLeggeMariaDB()
-        File.Delete(Path.Combine(Application.StartupPath, "Error.log"))
-        ' A fresh remote database from the shipped schema (the start script makes it again).
-        Leggi("DROP DATABASE contabilita", "")
-        EseguiStub("mariadb", "start")
-        CreaDatabase("Database")
         Dim messaggi As New List(Of String)
-        Dim timer As Timer = RispondiMessaggi(messaggi, DialogResult.Yes)
-
+        Dim principale As Standard.Principale = Accedi(messaggi)
         Dim riga As DataGridViewRow
         Try
-            Dim principale As Standard.Principale = Modulo("Principale")
-            Casella(principale, "TextBox5").Text = Application.StartupPath & "\Database.mdb"
-            Casella(principale, "TextBox1").Text = "Amministratore"
-            Casella(principale, "TextBox6").Text = "Gestore"
             Assert.AreEqual("0", Casella(principale, "TextBoxInternetCheck").Text)
-
-            ' The row that Identifica (the four boxes) and ATTIVA (InsNuovo) write.
-            Dim remoto As Form = Apri("ServerRemoto")
-            Assert.AreEqual("NON ATTIVO", Casella(remoto, "Label11").Text)
-            For Each valore As String() In {New String() {"TextBox1", "127.0.0.1"}, New String() {"TextBox2", "contabilita"}, New String() {"TextBox3", "ottica"}, New String() {"TextBox4", "ottica"}}
-                Casella(remoto, valore(0)).Text = valore(1)
-            Next
-            remoto.GetType().GetMethod("InsNuovo", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(remoto, Nothing)
-            remoto.Close()
-
-            ' Opened again, the form reads the active row; MODIFICA, answered Yes, switches the program.
-            remoto = Apri("ServerRemoto")
-            Assert.AreEqual("ATTIVO", Casella(remoto, "Label11").Text)
-            Assert.AreEqual("127.0.0.1", Casella(remoto, "TextBox1").Text)
-            Clic(remoto, "Button4")
-            remoto.Close()
+            PassaAMySql(principale)
             ' On a database never switched to, the upgrade asks (its options table is new) about birthday reminders.
             Assert.AreEqual(3, messaggi.Count, String.Join(" / ", messaggi))
             Assert.AreEqual("Il servizio è già attivo. Modificare i parametri?", messaggi(0))
@@ -58,9 +31,9 @@ Public Class ModoMySql
             Assert.AreEqual("ON|SI|SI|SI|SI|SI|SI", Sqlite("Database.mdb", "SELECT CampoA1,CampoA6,CampoA7,CampoA8,CampoA9,CampoA10,CampoA11 FROM Table19 WHERE CODICE='iNet'"))
             ' AggiornaDBINTERNET ran on MariaDB (it made SetPointFidelity, with its four rows); MODIFICA logged.
             Assert.AreEqual(4, Leggi("SELECT count(*) FROM SetPointFidelity", ""))
-            Assert.Greater(Leggi("SELECT count(*) FROM Operazioni WHERE Testo='MODIFICATO SISTEMA iNet' AND Utente=@valore", "Gestore"), 0)
+            Assert.Greater(Leggi("SELECT count(*) FROM Operazioni WHERE Testo='MODIFICATO SISTEMA iNet' AND Utente=@valore", "Mario"), 0)
 
-            ' A client written on MariaDB is listed by zAnagraficaClienti, opened as the Clienti menu does.
+            ' A client written on MariaDB is listed by zAnagraficaClienti, opened from Anagrafiche > Anagrafica Clienti.
             Dim cognome As String = "Prova" & DateTime.Now.Ticks
             Using cn As New MySqlConnection(Server)
                 cn.Open()
@@ -68,23 +41,18 @@ Public Class ModoMySql
                 cmd.Parameters.AddWithValue("@Cognome", cognome)
                 cmd.ExecuteNonQuery()
             End Using
-            Dim clienti As Form = Apri("zAnagraficaClienti")
+            Premi(principale, "ClientiToolStripMenuItem1")
+            Dim clienti As Form = Modulo("zAnagraficaClienti")
+            Attendi(Function() clienti.Visible)
             Dim griglia As DataGridView = Casella(clienti, "DataGridView1")
             riga = griglia.Rows.Cast(Of DataGridViewRow).FirstOrDefault(Function(r) cognome.Equals(r.Cells(2).Value))
-            clienti.Close()
+            Assert.AreEqual(3, messaggi.Count, String.Join(" / ", messaggi))
         Finally
-            timer.Stop()
-            ' Later tests get a new default Principale, with the plain forms' flags.
-            AzzeraModulo("Principale")
+            Esci(principale)
         End Try
         Assert.IsNotNull(riga, "row in the grid")
         Assert.AreEqual("Mario", riga.Cells(3).Value)
-        Assert.AreEqual(3, messaggi.Count, String.Join(" / ", messaggi))
         Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
-    End Sub
-
-    Private Shared Sub Clic(ByVal form As Form, ByVal nome As String)
-        GetType(Button).GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Casella(form, nome), New Object() {EventArgs.Empty})
     End Sub
 
     Private Shared Function Leggi(ByVal sql As String, ByVal valore As String) As Integer

@@ -28,15 +28,19 @@ Friend Module Programma
         Return GetType(Standard.Principale).Assembly.GetType("Standard.My.MyProject").GetProperty("Forms", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing)
     End Function
 
-    ' The form's default instance, opened as Principale opens it (MdiParent = Principale, Show). Principale
-    ' itself is not on screen (its start-up does not run here), so the child's Load and Shown, which the
-    ' screen would raise, are raised here.
+    ' The form's default instance, opened as Principale opens it (MdiParent = Principale, Show). Where
+    ' Principale itself is not on screen (its start-up has not run), the child's Load and Shown, which
+    ' the screen would raise, are raised here.
     Function Apri(ByVal nome As String) As Form
         Dim form As Form = Modulo(nome)
         form.MdiParent = Modulo("Principale")
         form.Show()
-        Solleva(form, "OnLoad")
-        Solleva(form, "OnShown")
+        If form.MdiParent.Visible Then
+            Application.DoEvents()
+        Else
+            Solleva(form, "OnLoad")
+            Solleva(form, "OnShown")
+        End If
         Return form
     End Function
 
@@ -79,6 +83,7 @@ Friend Module Programma
     ' A timer, started, that every 100 ms records the message boxes shown in messaggi and answers them:
     ' domanda to a question (its text ends in "?"), OK to a notice. The test stops it.
     Function RispondiMessaggi(ByVal messaggi As List(Of String), ByVal domanda As DialogResult) As Timer
+        Risposta = domanda
         Dim timer As New Timer With {.Interval = 100}
         AddHandler timer.Tick, Sub()
                                    For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
@@ -86,13 +91,106 @@ Friend Module Programma
                                            Dim campo As FieldInfo = f.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
                                            Dim testo As String = If(campo Is Nothing, f.Text, campo.GetValue(f))
                                            messaggi.Add(testo)
-                                           f.DialogResult = If(testo.EndsWith("?"), domanda, DialogResult.OK)
+                                           f.DialogResult = If(testo.EndsWith("?"), Risposta, DialogResult.OK)
                                        End If
                                    Next
                                End Sub
         timer.Start()
         Return timer
     End Function
+
+    ' The answer that the timer of RispondiMessaggi gives to a question.
+    Private Risposta As DialogResult
+    ' The timer of Accedi, stopped by Esci.
+    Private Risponditore As Timer
+
+    ' The main form as the program shows it, until its Shown has run (it sets TextBoxStep23 near its end, in one go).
+    Function Avvia() As Form
+        Dim principale As Form = Modulo("Principale")
+        principale.Show()
+        Attendi(Function() Casella(principale, "TextBoxStep23").Text = "1")
+        Return principale
+    End Function
+
+    ' InsUtente filled in and saved (SALVA); it closes itself when the user is made.
+    Sub NuovoUtente(ByVal form As Form, ByVal nome As String, ByVal password As String, ByVal ruolo As String)
+        Attendi(Function() form.Visible)
+        Casella(form, "TextBox1").Text = nome
+        Casella(form, "TextBox3").Text = password
+        Casella(form, "TextBox4").Text = password
+        Dim ruoli As ComboBox = Casella(form, "ComboBox1")
+        ruoli.SelectedIndex = ruoli.Items.IndexOf(ruolo)
+        CType(Casella(form, "Button1"), Button).PerformClick()
+        Attendi(Function() Not form.Visible)
+    End Sub
+
+    ' The program closed as its user closes it; the question about a backup copy is answered No.
+    Sub Chiudi(ByVal principale As Form)
+        Risposta = DialogResult.No
+        principale.Close()
+        Attendi(Function() principale.IsDisposed)
+    End Sub
+
+    ' A menu item of the form clicked, as its user clicks it.
+    Sub Premi(ByVal form As Form, ByVal voce As String)
+        CType(Casella(form, voce), ToolStripMenuItem).PerformClick()
+    End Sub
+
+    ' The program started on fresh databases as a shop starts it the first time, its administrator
+    ' (Mario, password prova1) made through InsUtente as the start asks, so the menus are open and
+    ' the user is logged in. From the start on, the message boxes are recorded in messaggi and
+    ' answered: domanda to a question, OK to a notice. Esci ends it.
+    Function Accedi(ByVal messaggi As List(Of String), Optional ByVal domanda As DialogResult = DialogResult.Yes) As Standard.Principale
+        For Each db As String In {"Database", "Upgrade", "FTPADB", "Prontuario"}
+            CreaDatabase(db)
+        Next
+        File.Delete(Path.Combine(Application.StartupPath, "Error.log"))
+        AzzeraModulo("Principale")
+        Risponditore = RispondiMessaggi(messaggi, domanda)
+        Dim principale As Form = Avvia()
+        NuovoUtente(Modulo("InsUtente"), "Mario", "prova1", "Amministratore")
+        Risposta = domanda
+        messaggi.Clear()
+        Return principale
+    End Function
+
+    ' The program of Accedi closed (the backup question answered No), its message boxes no longer
+    ' answered, and its default instance dropped for the next test.
+    Sub Esci(ByVal principale As Form)
+        Try
+            If Not principale.IsDisposed Then Chiudi(principale)
+        Finally
+            Risponditore.Stop()
+            AzzeraModulo("Principale")
+        End Try
+    End Sub
+
+    ' The switch to the MySQL mode through Opzioni > Server Remoto (ServerRemoto's own code), on a
+    ' remote database made afresh from the shipped schemas (MariaDB of stubs/mariadb, 127.0.0.1,
+    ' contabilita, ottica/ottica): the row that IDENTIFICA and ATTIVA write (InsNuovo), then MODIFICA,
+    ' answered Yes, which turns the z forms on. The licence keeps the menu item and ATTIVA locked
+    ' here, so the form is opened as the item opens it and the test begins behind that check.
+    Sub PassaAMySql(ByVal principale As Form)
+        Using cn As New MySql.Data.MySqlClient.MySqlConnection("Data Source=127.0.0.1;User=ottica;Password=ottica;")
+            cn.Open()
+            For Each db As String In {"contabilita", "fattureonline", "rol", "ecommerce"}
+                Call New MySql.Data.MySqlClient.MySqlCommand("DROP DATABASE IF EXISTS " & db, cn).ExecuteNonQuery()
+            Next
+        End Using
+        EseguiStub("mariadb", "start")
+        Dim domanda As DialogResult = Risposta
+        Risposta = DialogResult.Yes
+        Dim remoto As Form = Apri("ServerRemoto")
+        For Each valore As String() In {New String() {"TextBox1", "127.0.0.1"}, New String() {"TextBox2", "contabilita"}, New String() {"TextBox3", "ottica"}, New String() {"TextBox4", "ottica"}}
+            Casella(remoto, valore(0)).Text = valore(1)
+        Next
+        remoto.GetType().GetMethod("InsNuovo", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(remoto, Nothing)
+        remoto.Close()
+        remoto = Apri("ServerRemoto")
+        GetType(Button).GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Casella(remoto, "Button4"), New Object() {EventArgs.Empty})
+        remoto.Close()
+        Risposta = domanda
+    End Sub
 
     ' The database nome.mdb beside the program, made anew from nome.sql beside the sources.
     Sub CreaDatabase(ByVal nome As String)

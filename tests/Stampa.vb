@@ -5,7 +5,8 @@ Imports NUnit.Framework
 
 ' The phone book's print (RubricaTelefonica, STAMPA) on the printer stand-in: CUPS with the cups-pdf
 ' printer as default (stubs/print/setup, run as root), so the job becomes a PDF in the folder given.
-' The form opens its print preview; the test presses the preview's print, as a user does.
+' The form, opened from Anagrafiche > Rubrica Telefonica, opens its print preview; the test presses
+' the preview's print, as a user does.
 <TestFixture>
 Public Class Stampa
 
@@ -14,10 +15,9 @@ Public Class Stampa
         Dim cartella As String = Path.Combine(Application.StartupPath, "Stampe")
         If Directory.Exists(cartella) Then Directory.Delete(cartella, True)
         EseguiStub("print", "setup", """" & cartella & """")
-        CreaDatabase("Database")
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Accedi(messaggi)
         Sqlite("Database.mdb", "INSERT INTO Anagrafica (RagioneSociale,Cognome,Nome,Tel1,Mail1) VALUES ('','Rossi','Mario','0123456','mario@example.org')")
-        Dim principale As Form = Modulo("Principale")
-        Casella(principale, "TextBox5").Text = Application.StartupPath & "\Database.mdb"
 
         Dim anteprime As New List(Of String)
         Dim timer As New System.Windows.Forms.Timer With {.Interval = 100}
@@ -33,14 +33,16 @@ Public Class Stampa
                                    Next
                                End Sub
         timer.Start()
-        Dim rubrica As Form = Modulo("RubricaTelefonica")
-        rubrica.MdiParent = principale
-        rubrica.Show()
-        CType(Casella(rubrica, "CheckBox1"), CheckBox).Checked = True ' CLIENTI
-        Chiama(rubrica, "Button1_Click")
-        Chiama(rubrica, "Button7_Click")
-        timer.Stop()
-        rubrica.Close()
+        Try
+            Premi(principale, "RubricaTelefonicaToolStripMenuItem")
+            Dim rubrica As Form = Modulo("RubricaTelefonica")
+            CType(Casella(rubrica, "CheckBox1"), CheckBox).Checked = True ' CLIENTI
+            CType(Casella(rubrica, "Button1"), Button).PerformClick()
+            CType(Casella(rubrica, "Button7"), Button).PerformClick()
+        Finally
+            timer.Stop()
+            Esci(principale)
+        End Try
 
         Assert.AreEqual({"PDF"}, anteprime.ToArray())
         Dim pdf As String() = {}

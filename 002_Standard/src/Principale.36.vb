@@ -549,4 +549,129 @@ Partial Public Class Principale
         ReFunControlli = 0
     End Sub
 
+    Private Sub MerceToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MerceToolStripMenuItem.Click
+        Audio("Click")
+    End Sub
+
+    Private Sub ToolStripMenuItem22_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem22.Click
+        Audio("Click")
+        If controlli() = 0 Then
+            If TextBoxiMerce.Text = "0" Then
+                Vendita.MdiParent = Me
+                Vendita.Show()
+            End If
+        Else
+            MsgBox("Problema al DataBase!", MsgBoxStyle.Exclamation)
+        End If
+        ReFunControlli = 0
+    End Sub
+
+    Private Sub ToolStripMenuItem23_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem23.Click
+        Audio("Click")
+        If controlli() = 0 Then
+            If TextBoxiMerce.Text = "0" Then
+                SituazioneVendite.MdiParent = Me
+                SituazioneVendite.Show()
+            Else
+                zSituazioneVendite.MdiParent = Me
+                zSituazioneVendite.Show()
+            End If
+        Else
+            MsgBox("Problema al DataBase!", MsgBoxStyle.Exclamation)
+        End If
+        ReFunControlli = 0
+    End Sub
+
+    Private Sub StatisticheVenditeToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StatisticheVenditeToolStripMenuItem.Click
+        Audio("Click")
+        If controlli() = 0 Then
+            If TextBoxiMerce.Text = "0" Then
+                Marketing.MdiParent = Me
+                Marketing.Show()
+            Else
+                zMarketing.MdiParent = Me
+                zMarketing.Show()
+            End If
+        Else
+            MsgBox("Problema al DataBase!", MsgBoxStyle.Exclamation)
+        End If
+        ReFunControlli = 0
+    End Sub
+
+    Private Sub NumerazioniDateToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NumerazioniDateToolStripMenuItem.Click
+        Audio("Click")
+        If controlli() = 0 Then
+            If TextBoxiContabilità.Text = "0" Then
+                NumerazioniDateContabilità.MdiParent = Me
+                NumerazioniDateContabilità.Show()
+            Else
+                zNumerazioniDateContabilità.MdiParent = Me
+                zNumerazioniDateContabilità.Show()
+            End If
+        Else
+            MsgBox("Problema al DataBase!", MsgBoxStyle.Exclamation)
+        End If
+        ReFunControlli = 0
+    End Sub
+
+    Private Sub ToolStripMenuItem25_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem25.Click
+        Audio("Click")
+        If controlli() = 0 Then
+            ' The mail settings serve the plain and the z mail forms alike.
+            DatiMail.MdiParent = Me
+            DatiMail.Show()
+        Else
+            MsgBox("Problema al DataBase!", MsgBoxStyle.Exclamation)
+        End If
+        ReFunControlli = 0
+    End Sub
+
+    Private Sub ToolStripMenuItem31_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem31.Click
+        Audio("Click")
+        If controlli() = 0 Then
+            If TextBoxiContabilità.Text = "0" Then
+                GestMisura.MdiParent = Me
+                GestMisura.Show()
+            Else
+                zGestMisura.MdiParent = Me
+                zGestMisura.Show()
+            End If
+        Else
+            MsgBox("Problema al DataBase!", MsgBoxStyle.Exclamation)
+        End If
+        ReFunControlli = 0
+    End Sub
+
+    Private Sub ToolStripMenuItem32_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem32.Click
+        Audio("Click")
+        If controlli() = 0 Then
+            If TextBoxiContabilità.Text = "0" Then
+                GestPagamento.MdiParent = Me
+                GestPagamento.Show()
+            Else
+                zGestPagamento.MdiParent = Me
+                zGestPagamento.Show()
+            End If
+        Else
+            MsgBox("Problema al DataBase!", MsgBoxStyle.Exclamation)
+        End If
+        ReFunControlli = 0
+    End Sub
+
+    Private Sub ToolStripMenuItem34_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem34.Click
+        Audio("Click")
+        If controlli() = 0 Then
+            If TextBoxiContabilità.Text = "0" Then
+                GestArtIva.MdiParent = Me
+                GestArtIva.Show()
+            Else
+                zGestArtIva.MdiParent = Me
+                zGestArtIva.Show()
+            End If
+        Else
+            MsgBox("Problema al DataBase!", MsgBoxStyle.Exclamation)
+        End If
+        ReFunControlli = 0
+    End Sub
+
 End Class
