@@ -173,7 +173,7 @@ Public Class AnagraficaFornitori
             cmd = New OleDbCommand(strsql, objConnection)
             rec = cmd.ExecuteReader()
             ' Cells take fixed ordinals of SELECT *, so the column order of Fornitori matters:
-            ' TELEFONO comes from ordinal 21 and P.IVA from 17.
+            ' TELEFONO comes from ordinal 20 (Tel1, as the supplier card reads it) and P.IVA from 17.
             For I = 0 To TotRecord - 1
                 rec.Read()
                 DataGridView1.Rows(I).Cells(0).Value = rec(0)
@@ -181,7 +181,7 @@ Public Class AnagraficaFornitori
                 DataGridView1.Rows(I).Cells(2).Value = rec(2).ToString
                 DataGridView1.Rows(I).Cells(3).Value = rec(3).ToString
                 DataGridView1.Rows(I).Cells(4).Value = rec(4).ToString
-                DataGridView1.Rows(I).Cells(5).Value = rec(21).ToString()
+                DataGridView1.Rows(I).Cells(5).Value = rec(20).ToString()
                 DataGridView1.Rows(I).Cells(6).Value = rec(24).ToString()
                 DataGridView1.Rows(I).Cells(7).Value = rec(17).ToString()
                 DataGridView1.Rows(I).Cells(8).Value = rec(12).ToString()
@@ -222,8 +222,8 @@ L0:
     Private Sub Button5_Click(sender As Object, e As EventArgs) Handles Button5.Click
         ' RowCount becomes a Boolean here; any nonzero count opens the form.
         If DataGridView1.RowCount Then
-            ModFornitore.MdiParent = Principale
-            ModFornitore.Show()
+            SchedaFornitore.MdiParent = Principale
+            SchedaFornitore.Show()
             Me.Close()
         End If
     End Sub

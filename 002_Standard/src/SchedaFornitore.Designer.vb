@@ -137,7 +137,6 @@ Partial Class SchedaFornitore
         Me.Button3.TabIndex = 319
         Me.Button3.Text = "ELEIMINA IL RAPPRESENTANTE SELEZIONATO"
         Me.Button3.UseVisualStyleBackColor = False
-        Me.Button3.Visible = False
         '
         'Button1
         '
@@ -151,7 +150,6 @@ Partial Class SchedaFornitore
         Me.Button1.TabIndex = 318
         Me.Button1.Text = "MODIFICA IL RAPPRESENTANTE SELEZIONATO"
         Me.Button1.UseVisualStyleBackColor = False
-        Me.Button1.Visible = False
         '
         'Button5
         '
@@ -164,7 +162,6 @@ Partial Class SchedaFornitore
         Me.Button5.TabIndex = 317
         Me.Button5.Text = "INSERISCI UN NUOVO RAPPRESENTANTE "
         Me.Button5.UseVisualStyleBackColor = False
-        Me.Button5.Visible = False
         '
         'Label11
         '
@@ -220,7 +217,6 @@ Partial Class SchedaFornitore
         Me.Button2.TabIndex = 310
         Me.Button2.Text = "Salva Modifiche"
         Me.Button2.UseVisualStyleBackColor = False
-        Me.Button2.Visible = False
         '
         'Label1
         '

@@ -151,7 +151,26 @@ Err_Handler:
         salvamodificheanagarafica()
     End Sub
     Private Sub salvamodificheanagarafica()
-
+        On Error GoTo Err_Handler
+        SalvaDati(objConnection, Me, ID)
+        Exit Sub
+Err_Handler:
+        SegnalaErrore(Me.Name)
+    End Sub
+    ''' <summary>
+    ''' The fields of a supplier card saved into its Fornitori row, the columns riempicampi reads
+    ''' them from; zSchedaFornitore saves through it on MySQL.
+    ''' </summary>
+    Friend Shared Sub SalvaDati(ByVal cn As System.Data.Common.DbConnection, ByVal scheda As Form, ByVal id As Integer)
+        Dim valori As New List(Of Object)
+        For Each campo As String In {"TextBox1", "TextBox2", "TextBox3", "TextBox4", "TextBox6", "TextBox7", "TextBox8", "TextBox9", "TextBox10", "TextBox11", "TextBox12", "TextBox5", "TextBox13", "TextBox14", "TextBox15", "TextBox16"}
+            valori.Add(CampoDi(scheda, campo).Text)
+        Next
+        valori.AddRange(DividiNote(CampoDi(scheda, "TextBox26").Text))
+        valori.Add(id)
+        EseguiComando(cn, "UPDATE Fornitori SET RagioneSociale=@p0,Cognome=@p1,Nome=@p2,CodiceFiscale=@p3,Sesso=@p4,Piva=@p5,ResCitta=@p6,ResVia=@p7,ResN=@p8,ResCap=@p9,ResStato=@p10,ResProvincia=@p11,Tel1=@p12,Fax1=@p13,Cell1=@p14,Mail1=@p15,Nota1=@p16,Nota2=@p17,Nota3=@p18,Nota4=@p19 WHERE ID=@p20", valori.ToArray())
+        RegistraOperazione(cn, "Modificato il fornitore: " & valori(0) & " (" & valori(1) & " " & valori(2) & ")")
+        MsgBox("I dati del fornitore sono stati modificati.")
     End Sub
 
     Private Sub Button19_Click(sender As Object, e As EventArgs) Handles Button19.Click
@@ -229,8 +248,8 @@ Err_Handler:
     End Sub
 
     Private Sub DataGridView1_SelectionChanged(sender As Object, e As EventArgs) Handles DataGridView1.SelectionChanged
-
-
+        Button1.Enabled = DataGridView1.CurrentRow IsNot Nothing
+        Button3.Enabled = Button1.Enabled
     End Sub
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
         modificarappresentante()

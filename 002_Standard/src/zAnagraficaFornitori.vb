@@ -126,14 +126,14 @@ Public Class zAnagraficaFornitori
             For Riga = 0 To Conto - 1
                 Records.Read()
                 ' Grid cells are filled by ordinal from SELECT *, so they follow the physical
-                ' column order of Fornitori: cells 5 to 10 take columns 21, 24, 17, 12, 13 and 18.
+                ' column order of Fornitori: cells 5 to 10 take columns 20, 24, 17, 12, 13 and 18.
                 ' Adding or reordering table columns shifts every mapping here.
                 DataGridView1.Rows.Item(Riga).Cells(0).Value = (Records(0))
                 DataGridView1.Rows.Item(Riga).Cells(1).Value = Records(1).ToString()
                 DataGridView1.Rows.Item(Riga).Cells(2).Value = Records(2).ToString()
                 DataGridView1.Rows.Item(Riga).Cells(3).Value = Records(3).ToString()
                 DataGridView1.Rows.Item(Riga).Cells(4).Value = Records(4).ToString()
-                DataGridView1.Rows.Item(Riga).Cells(5).Value = Records(21).ToString()
+                DataGridView1.Rows.Item(Riga).Cells(5).Value = Records(20).ToString()
                 DataGridView1.Rows.Item(Riga).Cells(6).Value = Records(24).ToString()
                 DataGridView1.Rows.Item(Riga).Cells(7).Value = Records(17).ToString()
                 DataGridView1.Rows.Item(Riga).Cells(8).Value = Records(12).ToString()
@@ -177,8 +177,8 @@ Errore:
 
     Private Sub Button5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button5.Click
         If DataGridView1.RowCount <> 0 Then
-            zModFornitore.MdiParent = Principale
-            zModFornitore.Show()
+            zSchedaFornitore.MdiParent = Principale
+            zSchedaFornitore.Show()
             ' Unlike Button2, this path closes the list after opening the edit form.
             Me.Close()
         End If

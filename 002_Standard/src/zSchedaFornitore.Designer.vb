@@ -778,7 +778,6 @@ Partial Class zSchedaFornitore
         Me.Button3.TabIndex = 401
         Me.Button3.Text = "ELEIMINA IL RAPPRESENTANTE SELEZIONATO"
         Me.Button3.UseVisualStyleBackColor = False
-        Me.Button3.Visible = False
         '
         'Button1
         '
@@ -791,7 +790,6 @@ Partial Class zSchedaFornitore
         Me.Button1.TabIndex = 400
         Me.Button1.Text = "MODIFICA IL RAPPRESENTANTE SELEZIONATO"
         Me.Button1.UseVisualStyleBackColor = False
-        Me.Button1.Visible = False
         '
         'Button5
         '
@@ -803,7 +801,6 @@ Partial Class zSchedaFornitore
         Me.Button5.TabIndex = 399
         Me.Button5.Text = "INSERISCI UN NUOVO RAPPRESENTANTE "
         Me.Button5.UseVisualStyleBackColor = False
-        Me.Button5.Visible = False
         '
         'zSchedaFornitore
         '

@@ -26,7 +26,7 @@ Public Class zSchedaFornitore
         ' The supplier ID comes from the current row of the list grid. It is copied into hidden
         ' TextBox35 because riempistorico and nuovocontatto read the ID from there rather than
         ' from the field.
-        ID = AnagraficaFornitori.DataGridView1.Item(0, AnagraficaFornitori.DataGridView1.CurrentRow.Index).Value
+        ID = zAnagraficaFornitori.DataGridView1.Item(0, zAnagraficaFornitori.DataGridView1.CurrentRow.Index).Value
         zAnagraficaFornitori.Close()
         TextBox35.Text = ID
         ' riempicampi reads the supplier row into the text boxes, then the representatives and
@@ -157,7 +157,11 @@ L0:
 
     End Sub
     Private Sub salvamodificheanagarafica()
-
+        On Error GoTo L0
+        SchedaFornitore.SalvaDati(objConnection, Me, ID)
+        Exit Sub
+L0:
+        SegnalaErrore(Me.Name)
     End Sub
 
     Private Sub Button19_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button19.Click
@@ -172,8 +176,8 @@ L0:
     End Sub
 
     Private Sub InsNuovoR()
-        InsRappresentante.MdiParent = Principale
-        InsRappresentante.Show()
+        zInsRappresentante.MdiParent = Principale
+        zInsRappresentante.Show()
     End Sub
 
     Private Sub riempirasppresentanti()
@@ -249,8 +253,8 @@ L0:
     End Sub
 
     Private Sub DataGridView1_SelectionChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DataGridView1.SelectionChanged
-
-
+        Button1.Enabled = DataGridView1.CurrentRow IsNot Nothing
+        Button3.Enabled = Button1.Enabled
     End Sub
 
     Private Sub Button1_Click(sender As System.Object, e As System.EventArgs) Handles Button1.Click
@@ -258,8 +262,8 @@ L0:
     End Sub
 
     Private Sub modificarappresentante()
-        ModRappresentante.MdiParent = Principale
-        ModRappresentante.Show()
+        zModRappresentante.MdiParent = Principale
+        zModRappresentante.Show()
     End Sub
 
     Private Sub Button3_Click(sender As System.Object, e As System.EventArgs) Handles Button3.Click

@@ -1,0 +1,119 @@
+Imports MySql.Data.MySqlClient
+Imports NUnit.Framework
+
+' The registers of suppliers, employees and representatives, the calendar, the agenda and the
+' shops' network, each opened from its menu item with the program started and logged in, on the
+' Access files and, for the z forms, on MariaDB after the switch made through ServerRemoto.
+<TestFixture>
+Public Class Fornitori
+
+    ' Anagrafiche > Anagrafica Fornitori: a new supplier (InsFornitore), listed with its phone,
+    ' modified (ModFornitore), its card (SchedaFornitore) saved with a contact and a representative,
+    ' its web site (SitiWeb), then deleted.
+    <Test>
+    Public Sub AnagraficaFornitoriInserisceModificaSchedaEdElimina()
+        Fornitori(False)
+    End Sub
+
+    <Test>
+    Public Sub zAnagraficaFornitoriSuMariaDB()
+        Fornitori(True)
+    End Sub
+
+    Private Sub Fornitori(ByVal remoto As Boolean)
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Dim z As String = If(remoto, "z", "")
+        Try
+            If remoto Then PassaAMySql(principale) : messaggi.Clear()
+            Premi(principale, "AnagraficaFornitoriToolStripMenuItem")
+            Premi(Modulo(z & "AnagraficaFornitori"), "Button1")
+            Dim scheda As Form = Modulo(z & "InsFornitore")
+            Scrivi(scheda, "TextBox1", "Lenti Srl", "TextBox13", "06 1234567", "TextBox8", "Roma", "TextBox19", "Milano", "TextBox26", "Consegna il giovedì")
+            Premi(scheda, "Button1")
+            Assert.AreEqual("Il fornitore è stato inserito.", messaggi.Last())
+            Assert.AreEqual("Lenti Srl|06 1234567|Roma|Milano|Consegna il giovedì|Lenti Srl", Leggi(remoto, "SELECT RagioneSociale,Tel1,ResCitta,DomCitta,Nota1,NomeMerce FROM Fornitori"))
+
+            ' The register is back, with the new supplier and its phone.
+            Dim registro As Form = Modulo(z & "AnagraficaFornitori")
+            Assert.IsTrue(registro.Visible)
+            Dim riga As DataGridViewRow = Griglia(registro, "DataGridView1").Rows(0)
+            Assert.AreEqual("Lenti Srl|06 1234567|Milano", String.Join("|", riga.Cells(1).Value, riga.Cells(5).Value, riga.Cells(8).Value))
+
+            Premi(registro, "Button2")
+            scheda = Modulo(z & "ModFornitore")
+            Assert.AreEqual("06 1234567", Casella(scheda, "TextBox13").Text)
+            Scrivi(scheda, "TextBox13", "06 7654321", "TextBox16", "ordini@lenti.example")
+            Premi(scheda, "Button1")
+            Assert.AreEqual("I dati del fornitore sono stati modificati.", messaggi.Last())
+            Assert.AreEqual("06 7654321|ordini@lenti.example|Roma", Leggi(remoto, "SELECT Tel1,Mail1,ResCitta FROM Fornitori"))
+
+            ' The card: its data saved, a contact, a representative, the web site.
+            Premi(registro, "Button5")
+            scheda = Modulo(z & "SchedaFornitore")
+            Assert.AreEqual("06 7654321", Casella(scheda, "TextBox13").Text)
+            Scrivi(scheda, "TextBox6", "http://127.0.0.1/lenti", "TextBox7", "01234567890")
+            Premi(scheda, "Button2")
+            Assert.AreEqual("http://127.0.0.1/lenti|01234567890|06 7654321", Leggi(remoto, "SELECT Sesso,Piva,Tel1 FROM Fornitori"))
+            Premi(scheda, "Button8")
+            Scrivi(scheda, "TextBox17", "Telefonata", "TextBox18", "Ordinate 10 lenti")
+            Premi(scheda, "Button7")
+            Assert.AreEqual("Telefonata|Ordinate 10 lenti", Leggi(remoto, "SELECT Tipologia,Nota1 FROM ContattiFornitori"))
+            Assert.AreEqual(1, Griglia(scheda, "DataGridView2").RowCount)
+
+            Premi(scheda, "Button10")
+            Dim siti As Form = Modulo(z & "SitiWeb")
+            Assert.AreEqual("http://127.0.0.1/lenti", Casella(siti, "TextBox1").Text)
+            siti.Close()
+
+            scheda.Close()
+            registro = Modulo(z & "AnagraficaFornitori")
+            Griglia(registro, "DataGridView1").CurrentCell = Griglia(registro, "DataGridView1").Rows(0).Cells(1)
+            Premi(registro, "Button3")
+            Assert.AreEqual("0", Leggi(remoto, "SELECT count(*) FROM Fornitori"))
+            Assert.AreEqual(0, Griglia(registro, "DataGridView1").RowCount)
+        Finally
+            Esci(principale)
+        End Try
+        Assert.IsFalse(IO.File.Exists(IO.Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+    End Sub
+
+    ' A button of the form clicked, as its user clicks it.
+    Private Shared Sub Premi(ByVal form As Form, ByVal pulsante As String)
+        Dim controllo As Object = Casella(form, pulsante)
+        If TypeOf controllo Is ToolStripMenuItem Then
+            Programma.Premi(form, pulsante)
+        Else
+            ' Button.PerformClick needs the button on screen; the click itself is what the user gives.
+            GetType(Button).GetMethod("OnClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(controllo, New Object() {EventArgs.Empty})
+        End If
+        Application.DoEvents()
+    End Sub
+
+    ' Text boxes of the form filled: name, value, name, value...
+    Private Shared Sub Scrivi(ByVal form As Form, ByVal ParamArray valori() As String)
+        For i As Integer = 0 To valori.Length - 1 Step 2
+            Casella(form, valori(i)).Text = valori(i + 1)
+        Next
+    End Sub
+
+    Private Shared Function Griglia(ByVal form As Form, ByVal nome As String) As DataGridView
+        Return Casella(form, nome)
+    End Function
+
+    ' The rows of a query, on the Access file or on MariaDB: values joined by |, rows by newline.
+    Private Shared Function Leggi(ByVal remoto As Boolean, ByVal sql As String) As String
+        If Not remoto Then Return Sqlite("Database.mdb", sql)
+        Dim righe As New List(Of String)
+        Using cn As New MySqlConnection("Data Source=127.0.0.1;Database=contabilita;User=ottica;Password=ottica;")
+            cn.Open()
+            Using dr As MySqlDataReader = New MySqlCommand(sql, cn).ExecuteReader()
+                While dr.Read()
+                    righe.Add(String.Join("|", Enumerable.Range(0, dr.FieldCount).Select(Function(i) dr(i).ToString())))
+                End While
+            End Using
+        End Using
+        Return String.Join(vbLf, righe)
+    End Function
+
+End Class
