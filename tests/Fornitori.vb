@@ -78,6 +78,59 @@ Public Class Fornitori
         Assert.IsFalse(IO.File.Exists(IO.Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
     End Sub
 
+    ' Anagrafiche > Anagrafica Dipendenti: a new employee (InsDipendente), listed, modified
+    ' (ModDipendente), its card (SchedaDipendente) saved, then deleted.
+    <Test>
+    Public Sub AnagraficaDipendentiInserisceModificaSchedaEdElimina()
+        Dipendenti(False)
+    End Sub
+
+    <Test>
+    Public Sub zAnagraficaDipendentiSuMariaDB()
+        Dipendenti(True)
+    End Sub
+
+    Private Sub Dipendenti(ByVal remoto As Boolean)
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Dim z As String = If(remoto, "z", "")
+        Try
+            If remoto Then PassaAMySql(principale) : messaggi.Clear()
+            Premi(principale, "AnagraficaDipendentiToolStripMenuItem")
+            Premi(Modulo(z & "AnagraficaDipendenti"), "Button1")
+            Dim scheda As Form = Modulo(z & "InsDipendente")
+            Scrivi(scheda, "TextBox2", "Bianchi", "TextBox3", "Anna", "TextBox6", "F", "TextBox15", "333 1234567")
+            CType(Casella(scheda, "DateTimePicker1"), DateTimePicker).Value = #3/15/1990#
+            Premi(scheda, "Button1")
+            Assert.AreEqual("Il dipendente è stato inserito.", messaggi.Last())
+            Assert.AreEqual("Bianchi|Anna|F|333 1234567|1990", Leggi(remoto, "SELECT Cognome,Nome,Sesso,Cell1,strftime('%Y',DataNascita) FROM Dipendenti".Replace("strftime('%Y',DataNascita)", If(remoto, "year(DataNascita)", "strftime('%Y',DataNascita)"))))
+
+            Dim registro As Form = Modulo(z & "AnagraficaDipendenti")
+            Assert.AreEqual("Bianchi|Anna|333 1234567", String.Join("|", Griglia(registro, "DataGridView1").Rows(0).Cells.Cast(Of DataGridViewCell).Where(Function(c) {2, 3, 6}.Contains(c.ColumnIndex)).Select(Function(c) c.Value)))
+            Premi(registro, "Button2")
+            scheda = Modulo(z & "ModDipendente")
+            Assert.AreEqual("Anna", Casella(scheda, "TextBox3").Text)
+            Scrivi(scheda, "TextBox8", "Torino")
+            Premi(scheda, "Button1")
+            Assert.AreEqual("Torino", Leggi(remoto, "SELECT ResCitta FROM Dipendenti"))
+
+            Premi(registro, "Button5")
+            scheda = Modulo("SchedaDipendente")
+            Assert.AreEqual("Bianchi|Torino", Casella(scheda, "TextBox2").Text & "|" & Casella(scheda, "TextBox8").Text)
+            Scrivi(scheda, "TextBox16", "anna@ottica.example")
+            Premi(scheda, "Button1")
+            Assert.AreEqual("anna@ottica.example", Leggi(remoto, "SELECT Mail1 FROM Dipendenti"))
+
+            registro = Modulo(z & "AnagraficaDipendenti")
+            Premi(registro, "Button3")
+            Assert.AreEqual("0", Leggi(remoto, "SELECT count(*) FROM Dipendenti"))
+            Assert.AreEqual("Eliminato il dipendente  (Bianchi Anna)", Leggi(remoto, "SELECT Testo FROM Operazioni ORDER BY ID DESC LIMIT 1"))
+        Finally
+            Esci(principale)
+        End Try
+        Assert.IsFalse(IO.File.Exists(IO.Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+    End Sub
+
     ' A button of the form clicked, as its user clicks it.
     Private Shared Sub Premi(ByVal form As Form, ByVal pulsante As String)
         Dim controllo As Object = Casella(form, pulsante)
