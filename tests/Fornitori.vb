@@ -131,6 +131,73 @@ Public Class Fornitori
         Assert.IsFalse(IO.File.Exists(IO.Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
     End Sub
 
+    ' Anagrafiche > Anagrafica Rappresentanti: a new representative of a supplier (InsRappresentante),
+    ' modified (ModRappresentante); then, on the supplier's card, a second one added, modified and
+    ' deleted through the card's buttons, its list read again each time.
+    <Test>
+    Public Sub AnagraficaRappresentantiEDallaSchedaFornitore()
+        Rappresentanti(False)
+    End Sub
+
+    <Test>
+    Public Sub zAnagraficaRappresentantiSuMariaDB()
+        Rappresentanti(True)
+    End Sub
+
+    Private Sub Rappresentanti(ByVal remoto As Boolean)
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Dim z As String = If(remoto, "z", "")
+        Try
+            If remoto Then PassaAMySql(principale) : messaggi.Clear()
+            Leggi(remoto, "INSERT INTO Fornitori (RagioneSociale,Cognome,Nome,DataNascita) VALUES ('Montature Spa','','','2000-01-01')")
+            Dim fornitore As String = Leggi(remoto, "SELECT ID FROM Fornitori")
+            Premi(principale, "AnagraficaRappresentatiToolStripMenuItem")
+            Premi(Modulo(z & "AnagraficaRappresentanti"), "Button1")
+            Dim scheda As Form = Modulo(z & "InsRappresentante")
+            CType(Casella(scheda, "ComboBox1"), ComboBox).SelectedIndex = 0
+            Scrivi(scheda, "TextBox2", "Verdi", "TextBox3", "Luca", "TextBox15", "340 1111111")
+            Premi(scheda, "Button1")
+            Assert.AreEqual("Il rappresentante è stato inserito.", messaggi.Last())
+            Assert.AreEqual(fornitore & "|Verdi|Luca|340 1111111", Leggi(remoto, "SELECT FornitoreID,Cognome,Nome,Cell1 FROM Rappresentanti"))
+            Dim registro As Form = Modulo(z & "AnagraficaRappresentanti")
+            Premi(registro, "Button2")
+            scheda = Modulo(z & "ModRappresentante")
+            Assert.AreEqual("Montature Spa ( )|Verdi", CType(Casella(scheda, "ComboBox1"), ComboBox).Text & "|" & Casella(scheda, "TextBox2").Text)
+            Scrivi(scheda, "TextBox15", "340 2222222")
+            Premi(scheda, "Button1")
+            Assert.AreEqual("340 2222222", Leggi(remoto, "SELECT Cell1 FROM Rappresentanti"))
+            registro.Close()
+
+            ' The supplier's card: its representative listed, a second one added for the supplier.
+            Premi(principale, "AnagraficaFornitoriToolStripMenuItem")
+            Premi(Modulo(z & "AnagraficaFornitori"), "Button5")
+            Dim card As Form = Modulo(z & "SchedaFornitore")
+            Dim elenco As DataGridView = Griglia(card, "DataGridView1")
+            Assert.AreEqual("Verdi|340 2222222", elenco.Rows(0).Cells(2).Value & "|" & elenco.Rows(0).Cells(4).Value)
+            Premi(card, "Button5")
+            scheda = Modulo(z & "InsRappresentante")
+            Scrivi(scheda, "TextBox2", "Neri", "TextBox3", "Sara")
+            Premi(scheda, "Button1")
+            Assert.AreEqual(fornitore & "|Neri", Leggi(remoto, "SELECT FornitoreID,Cognome FROM Rappresentanti WHERE Nome='Sara'"))
+            Assert.AreEqual(2, elenco.RowCount)
+            elenco.CurrentCell = elenco.Rows(0).Cells(2)
+            Premi(card, "Button1")
+            scheda = Modulo(z & "ModRappresentante")
+            Assert.AreEqual("Neri", Casella(scheda, "TextBox2").Text)
+            Scrivi(scheda, "TextBox13", "06 5555555")
+            Premi(scheda, "Button1")
+            Assert.AreEqual("06 5555555", Leggi(remoto, "SELECT Tel1 FROM Rappresentanti WHERE Cognome='Neri'"))
+            elenco.CurrentCell = elenco.Rows(1).Cells(2)
+            Premi(card, "Button3")
+            Assert.AreEqual("Neri", Leggi(remoto, "SELECT Cognome FROM Rappresentanti"))
+            Assert.AreEqual(1, elenco.RowCount)
+        Finally
+            Esci(principale)
+        End Try
+        Assert.IsFalse(IO.File.Exists(IO.Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+    End Sub
+
     ' A button of the form clicked, as its user clicks it.
     Private Shared Sub Premi(ByVal form As Form, ByVal pulsante As String)
         Dim controllo As Object = Casella(form, pulsante)
@@ -156,7 +223,7 @@ Public Class Fornitori
 
     ' The rows of a query, on the Access file or on MariaDB: values joined by |, rows by newline.
     Private Shared Function Leggi(ByVal remoto As Boolean, ByVal sql As String) As String
-        If Not remoto Then Return Sqlite("Database.mdb", sql)
+        If Not remoto Then Return Sqlite("Database.mdb", sql.Replace("'2000-01-01'", "'2000-01-01 00:00:00'"))
         Dim righe As New List(Of String)
         Using cn As New MySqlConnection("Data Source=127.0.0.1;Database=contabilita;User=ottica;Password=ottica;")
             cn.Open()

@@ -144,6 +144,13 @@ Public Class InsFornitore
         Dim registro As Form = Elenco()
         registro.MdiParent = Principale
         registro.Show()
+        Aggiorna(registro)
+    End Sub
+
+    ''' <summary>
+    ''' The register's list read again, by its CERCA.
+    ''' </summary>
+    Protected Overridable Sub Aggiorna(ByVal registro As Form)
         CType(CampoDi(registro, "Button4"), Button).PerformClick()
     End Sub
 

@@ -1,6 +1,6 @@
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class InsRappresentante
-    Inherits System.Windows.Forms.Form
+    Inherits InsFornitore
 
     'Form esegue l'override del metodo Dispose per pulire l'elenco dei componenti.
     <System.Diagnostics.DebuggerNonUserCode()> _
@@ -22,27 +22,72 @@ Partial Class InsRappresentante
     'Non modificarla nell'editor del codice.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
-        Me.TextBox4 = New System.Windows.Forms.TextBox()
+        Me.Label29 = New System.Windows.Forms.Label()
+        Me.ComboBox1 = New System.Windows.Forms.ComboBox()
         Me.SuspendLayout()
         '
-        'TextBox4
+        'Label2
         '
-        Me.TextBox4.Location = New System.Drawing.Point(12, 12)
-        Me.TextBox4.Name = "TextBox4"
-        Me.TextBox4.Size = New System.Drawing.Size(190, 20)
-        Me.TextBox4.TabIndex = 0
+        Me.Label2.Text = "Cognome"
+        '
+        'Label3
+        '
+        Me.Label3.Text = "Nome"
+        '
+        'Label6
+        '
+        Me.Label6.Visible = False
+        '
+        'TextBox6
+        '
+        Me.TextBox6.Visible = False
+        '
+        'Label11
+        '
+        Me.Label11.Visible = False
+        '
+        'TextBox28
+        '
+        Me.TextBox28.Visible = False
+        '
+        'GroupBox2
+        '
+        Me.GroupBox2.Visible = False
+        '
+        'Label7
+        '
+        Me.Label7.Visible = True
+        '
+        'DateTimePicker1
+        '
+        Me.DateTimePicker1.Visible = True
+        '
+        'Label29
+        '
+        Me.Label29.AutoSize = True
+        Me.Label29.Location = New System.Drawing.Point(460, 228)
+        Me.Label29.Name = "Label29"
+        Me.Label29.TabIndex = 40
+        Me.Label29.Text = "Fornitore"
+        '
+        'ComboBox1
+        '
+        Me.ComboBox1.Location = New System.Drawing.Point(565, 225)
+        Me.ComboBox1.Name = "ComboBox1"
+        Me.ComboBox1.Size = New System.Drawing.Size(295, 21)
+        Me.ComboBox1.TabIndex = 41
+        Me.ComboBox1.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         '
         'InsRappresentante
         '
-        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
-        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.ClientSize = New System.Drawing.Size(300, 120)
-        Me.Controls.Add(Me.TextBox4)
+        Me.Controls.Add(Me.ComboBox1)
+        Me.Controls.Add(Me.Label29)
         Me.Name = "InsRappresentante"
-        Me.Text = "Ins Rappresentante"
+        Me.Text = "Nuovo Rappresentante"
         Me.ResumeLayout(False)
         Me.PerformLayout()
 
     End Sub
-    Friend WithEvents TextBox4 As System.Windows.Forms.TextBox
+    Friend WithEvents Label29 As System.Windows.Forms.Label
+    Friend WithEvents ComboBox1 As System.Windows.Forms.ComboBox
 End Class

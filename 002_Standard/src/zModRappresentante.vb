@@ -1,0 +1,20 @@
+Imports System.Data.Common
+
+''' <summary>
+''' ModRappresentante on the MySQL server, from zSchedaFornitore or zAnagraficaRappresentanti.
+''' </summary>
+Public Class zModRappresentante
+
+    Protected Overrides Function Connessione() As DbConnection
+        Return ConnessioneMySql()
+    End Function
+
+    Protected Overrides Function SchedaDelFornitore() As Form
+        Return zSchedaFornitore
+    End Function
+
+    Protected Overrides Function Registro() As Form
+        Return zAnagraficaRappresentanti
+    End Function
+
+End Class
