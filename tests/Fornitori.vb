@@ -198,6 +198,23 @@ Public Class Fornitori
         Assert.IsFalse(IO.File.Exists(IO.Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
     End Sub
 
+    ' Anagrafiche > Calendario: the year from this month on, today marked.
+    <Test>
+    Public Sub CalendarioMostraLAnno()
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Try
+            Premi(principale, "CalendarioToolStripMenuItem")
+            Dim calendario As MonthCalendar = Casella(Modulo("Calendario"), "MonthCalendar1")
+            Assert.IsTrue(calendario.Visible)
+            Assert.AreEqual(Date.Today, calendario.TodayDate)
+            Assert.AreEqual(New Drawing.Size(4, 3), calendario.CalendarDimensions)
+            Assert.AreEqual(0, messaggi.Count, String.Join(" / ", messaggi))
+        Finally
+            Esci(principale)
+        End Try
+    End Sub
+
     ' A button of the form clicked, as its user clicks it.
     Private Shared Sub Premi(ByVal form As Form, ByVal pulsante As String)
         Dim controllo As Object = Casella(form, pulsante)
