@@ -215,6 +215,77 @@ Public Class Fornitori
         End Try
     End Sub
 
+    ' Scadenzario > Giornaliero (ScadenzarioG), with two clients: today's list on opening, a new
+    ' appointment with no client and one with the second client, the first modified, duplicated,
+    ' marked done and deleted, and the second client's card opened from its appointment.
+    <Test>
+    Public Sub ScadenzarioGiornalieroAppuntamenti()
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Try
+            Sqlite("Database.mdb", "INSERT INTO Anagrafica (RagioneSociale,Cognome,Nome,DataNascita) VALUES ('','Rossi','Mario','1970-01-01 00:00:00'),('','Verdi','Luca','1980-01-01 00:00:00')")
+            Dim verdi As String = Sqlite("Database.mdb", "SELECT ID FROM Anagrafica WHERE Cognome='Verdi'")
+            Premi(principale, "GiornalieroToolStripMenuItem")
+            Dim agenda As Form = Modulo("ScadenzarioG")
+            Dim elenco As DataGridView = Griglia(agenda, "DataGridView2")
+            Dim clienti As ComboBox = Casella(agenda, "ComboBox5")
+            Assert.AreEqual({"Rossi Mario", "Verdi Luca"}, clienti.Items.Cast(Of String).ToArray())
+
+            Casella(agenda, "ComboBox2").Text = "10:00"
+            Scrivi(agenda, "TextBox1", "Mario", "TextBox8", "Negozio", "TextBox2", "Ordine", "TextBox26", "Ordinare le lenti")
+            Premi(agenda, "Button1")
+            Assert.AreEqual("La scadenza è stata inserita.", messaggi.Last())
+            Assert.AreEqual(1, elenco.RowCount)
+            Assert.AreEqual("", Casella(agenda, "TextBox26").Text)
+
+            clienti.SelectedIndex = 1
+            CType(Casella(agenda, "CheckBox4"), CheckBox).Checked = True
+            Casella(agenda, "ComboBox2").Text = "11:00"
+            Scrivi(agenda, "TextBox1", "Mario", "TextBox8", "Verdi Luca", "TextBox2", "Visita")
+            Premi(agenda, "Button1")
+            Assert.AreEqual("0|10|Ordinare le lenti" & vbLf & verdi & "|11|", Sqlite("Database.mdb", "SELECT Cliente,Orario,Nota1 FROM Scadenzario ORDER BY Orario"))
+            Assert.AreEqual(2, elenco.RowCount)
+            Assert.AreEqual("Verdi Luca", elenco.Rows(1).Cells(5).Value)
+
+            Clicca(elenco, 0)
+            Assert.AreEqual("Ordinare le lenti|10:00", Casella(agenda, "TextBox26").Text & "|" & Casella(agenda, "ComboBox2").Text)
+            Scrivi(agenda, "TextBox26", "Ordinate 2 lenti")
+            Premi(agenda, "Button2")
+            Assert.AreEqual("La scadenza è stata modificata.", messaggi.Last())
+            Clicca(elenco, 0)
+            Premi(agenda, "Button7")
+            Assert.AreEqual("Ordinate 2 lenti" & vbLf & "Ordinate 2 lenti", Sqlite("Database.mdb", "SELECT Nota1 FROM Scadenzario WHERE Orario=10"))
+            Assert.AreEqual(3, elenco.RowCount)
+            Clicca(elenco, 0)
+            Premi(agenda, "Button6")
+            Assert.AreEqual("La scadenza è stata segnata come fatta.", messaggi.Last())
+            Assert.AreEqual("S", Sqlite("Database.mdb", "SELECT Fatto FROM Scadenzario WHERE ID=" & elenco.Rows(0).Cells(0).Value))
+            Clicca(elenco, 1)
+            Premi(agenda, "Button3")
+            Assert.AreEqual("La scadenza è stata eliminata.", messaggi.Last())
+            Assert.AreEqual("2", Sqlite("Database.mdb", "SELECT count(*) FROM Scadenzario"))
+            Assert.AreEqual(2, elenco.RowCount)
+
+            ' The appointment of the client: its card (the patient's, out of the optician's menu),
+            ' which reads the client from the agenda by the code "5".
+            Clicca(elenco, 1)
+            Assert.AreEqual(verdi, Casella(agenda, "TextBox10").Text)
+            Premi(agenda, "Button9")
+            Assert.AreEqual("5", Casella(principale, "TextSchedaCli").Text)
+            Assert.IsTrue(Modulo(If(Casella(principale, "TextBoxMenuOculista").Text = "Ottica", "SchedaCliente", "SchedaPaziente")).Visible)
+        Finally
+            Esci(principale)
+        End Try
+        Assert.IsFalse(IO.File.Exists(IO.Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+    End Sub
+
+    ' A row of a list clicked, as its user clicks it.
+    Private Shared Sub Clicca(ByVal griglia As DataGridView, ByVal riga As Integer)
+        griglia.CurrentCell = griglia.Rows(riga).Cells(1)
+        GetType(DataGridView).GetMethod("OnCellClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(griglia, New Object() {New DataGridViewCellEventArgs(1, riga)})
+        Application.DoEvents()
+    End Sub
+
     ' A button of the form clicked, as its user clicks it.
     Private Shared Sub Premi(ByVal form As Form, ByVal pulsante As String)
         Dim controllo As Object = Casella(form, pulsante)

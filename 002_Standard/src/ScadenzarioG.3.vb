@@ -248,6 +248,7 @@ errore:
     Private Sub riempicombofiltro()
         On Error GoTo errore
         ComboBox4.Items.Clear()
+        ReDim CampiComboFiltro(7)
         TextBox9.Text = Replace(TextBox9.Text, "'", "''")
         ComboBox4.Items.Add(Label2.Text)
         CampiComboFiltro(0) = "AND Campo1 LIKE '%" & TextBox9.Text & "%'"

@@ -96,8 +96,14 @@ errorHandler:       'ERROR HANDLER
 
     End Sub
 
+    ''' <summary>
+    ''' The form opens on today's appointments, with the missed deadlines and the filter's fields.
+    ''' </summary>
     Private Sub Scadenzario_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
         riempicomboclienti()
+        riempicombofiltro()
+        scadenzesaltate()
+        CaricaScadenzeGiornaliere()
     End Sub
 
     Private Sub ControlloModuloSMS()
@@ -129,6 +135,7 @@ errorHandler:       'ERROR HANDLER
         conto = objReader.Item(0)
         objReader.Close()
         If conto > 0 Then
+            ReDim CLIENTE(conto)
             sql = "SELECT ID,RagioneSociale,Cognome,Nome FROM Anagrafica ORDER BY RagioneSociale, Cognome, Nome"
             objCommand = New OleDbCommand(sql, objConnection)
             objReader = objCommand.ExecuteReader()
