@@ -279,6 +279,72 @@ Public Class Fornitori
         Assert.IsFalse(IO.File.Exists(IO.Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
     End Sub
 
+    ' Scadenzario > Settimanale, Mensile, Annuale: the appointments of the week, month and year of
+    ' the day chosen, the next week's, and the card of an appointment's client.
+    <Test>
+    Public Sub ScadenzarioSettimanaleMensileAnnuale()
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Try
+            Dim cliente As String = ScadenzePerPeriodi(False)
+            Dim elenco As DataGridView = Periodo(principale, "SettimanaleToolStripMenuItem", "Scadenzario")
+            Assert.AreEqual("13/06/2022 Lun", Righe(elenco))
+            Premi(Modulo("Scadenzario"), "Button2")
+            Assert.AreEqual("20/06/2022 Lun2", Righe(elenco))
+            Premi(Modulo("Scadenzario"), "Button1")
+            Clicca(elenco, 0)
+            Assert.AreEqual(cliente, Casella(Modulo("Scadenzario"), "TextBox10").Text)
+            Premi(Modulo("Scadenzario"), "Button4")
+            Assert.AreEqual("2", Casella(principale, "TextSchedaCli").Text)
+            Assert.IsTrue(Modulo(If(Casella(principale, "TextBoxMenuOculista").Text = "Ottica", "SchedaCliente", "SchedaPaziente")).Visible)
+
+            Assert.AreEqual("13/06/2022 Lun|20/06/2022 Lun2", Righe(Periodo(principale, "MensileToolStripMenuItem", "ScadenzarioM")))
+            Assert.AreEqual("13/06/2022 Lun|20/06/2022 Lun2|05/07/2022 Lug", Righe(Periodo(principale, "AnnualeToolStripMenuItem", "ScadenzarioA")))
+            Assert.AreEqual("L'avvio di questa funzione potrebbe richiedere molto tempo." & vbCr & vbLf & "Procedere?", messaggi.Single())
+        Finally
+            Esci(principale)
+        End Try
+    End Sub
+
+    <Test>
+    Public Sub zScadenzarioSettimanaleSuMariaDB()
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Try
+            PassaAMySql(principale)
+            ScadenzePerPeriodi(True)
+            Dim elenco As DataGridView = Periodo(principale, "SettimanaleToolStripMenuItem", "zScadenzario")
+            Assert.AreEqual("13/06/2022 Lun", Righe(elenco))
+            Premi(Modulo("zScadenzario"), "Button2")
+            Assert.AreEqual("20/06/2022 Lun2", Righe(elenco))
+        Finally
+            Esci(principale)
+        End Try
+    End Sub
+
+    ' Four appointments: Monday 13 and 20 June 2022, 5 July 2022, 10 January 2023; the first for a client, whose ID is returned.
+    Private Shared Function ScadenzePerPeriodi(ByVal remoto As Boolean) As String
+        Leggi(remoto, "INSERT INTO Anagrafica (RagioneSociale,Cognome,Nome,DataNascita) VALUES ('','Verdi','Luca','1980-01-01')")
+        Dim cliente As String = Leggi(remoto, "SELECT ID FROM Anagrafica")
+        For Each riga As String In {"'2022-06-13',9,'Lun'," & cliente, "'2022-06-20',10,'Lun2',0", "'2022-07-05',11,'Lug',0", "'2023-01-10',12,'Gen',0"}
+            Leggi(remoto, "INSERT INTO Scadenzario (Data,Orario,Campo2,Cliente) VALUES (" & riga & ")")
+        Next
+        Return cliente
+    End Function
+
+    ' A period's list opened from its menu item on Wednesday 15 June 2022, as its user chooses the day.
+    Private Shared Function Periodo(ByVal principale As Form, ByVal voce As String, ByVal form As String) As DataGridView
+        Premi(principale, voce)
+        CType(Casella(Modulo(form), "DateTimePicker1"), DateTimePicker).Value = #6/15/2022#
+        Premi(Modulo(form), "Button3")
+        Return Griglia(Modulo(form), "DataGridView1")
+    End Function
+
+    ' The rows of a period's list: date and type.
+    Private Shared Function Righe(ByVal elenco As DataGridView) As String
+        Return String.Join("|", elenco.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells(1).Value & " " & r.Cells(3).Value))
+    End Function
+
     ' A row of a list clicked, as its user clicks it.
     Private Shared Sub Clicca(ByVal griglia As DataGridView, ByVal riga As Integer)
         griglia.CurrentCell = griglia.Rows(riga).Cells(1)
@@ -311,7 +377,7 @@ Public Class Fornitori
 
     ' The rows of a query, on the Access file or on MariaDB: values joined by |, rows by newline.
     Private Shared Function Leggi(ByVal remoto As Boolean, ByVal sql As String) As String
-        If Not remoto Then Return Sqlite("Database.mdb", sql.Replace("'2000-01-01'", "'2000-01-01 00:00:00'"))
+        If Not remoto Then Return Sqlite("Database.mdb", Text.RegularExpressions.Regex.Replace(sql, "'(\d{4}-\d\d-\d\d)'", "'$1 00:00:00'"))
         Dim righe As New List(Of String)
         Using cn As New MySqlConnection("Data Source=127.0.0.1;Database=contabilita;User=ottica;Password=ottica;")
             cn.Open()

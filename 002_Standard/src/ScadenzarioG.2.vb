@@ -357,6 +357,13 @@ Partial Public Class ScadenzarioG
         Return nClienti
     End Function
 
+    ''' <summary>
+    ''' The client's sales conditions (LavorazioniOrdinazioni), when open, read their deadlines
+    ''' again: their hidden CheckBox1 reloads the list, as aggiornacheckscheda does for the card.
+    ''' </summary>
     Private Sub aggiornacondizionivendita()
+        If LavorazioniOrdinazioni.Visible = True Then
+            LavorazioniOrdinazioni.CheckBox1.Checked = Not LavorazioniOrdinazioni.CheckBox1.Checked
+        End If
     End Sub
 End Class
