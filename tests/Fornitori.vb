@@ -345,6 +345,184 @@ Public Class Fornitori
         Return String.Join("|", elenco.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells(1).Value & " " & r.Cells(3).Value))
     End Function
 
+    ' Anagrafica On Line > Seleziona Rete (SelROL): the shop connects to its network; the program
+    ' keeps the network and the shop, opens the network's items and makes the network's tables.
+    <Test>
+    Public Sub SelezionaReteCollegaIlNegozio()
+        Rete(Sub(principale, messaggi)
+                 Assert.AreEqual("Collegamento Avvenuto.", messaggi.Single())
+                 Assert.AreEqual("1|0|Rete Ottica|segreta|Negozio Roma", Sqlite("Database.mdb", "SELECT * FROM ReteOnLine"))
+                 Assert.AreEqual("1|Negozio Roma", Casella(principale, "TextBoxROL").Text & "|" & Casella(principale, "TextBoxLocal").Text)
+                 For Each voce As String In {"CercaNellaReteToolStripMenuItem", "SincronizzaReteToolStripMenuItem", "InventarioCompletoToolStripMenuItem", "AnagraficaNellaReteToolStripMenuItem", "SincronizzaAnagraficaToolStripMenuItem", "CarioPerRemotoToolStripMenuItem"}
+                     Assert.IsTrue(CType(Casella(principale, voce), ToolStripMenuItem).Enabled, voce)
+                 Next
+                 Assert.AreEqual("21", LeggiRete("SELECT count(*) FROM information_schema.tables WHERE table_schema='rol' AND table_name LIKE '%ol1'"))
+             End Sub)
+    End Sub
+
+    ' Merce > Ricerca On Line: Sincronizza Rete Merce (SincronizzaROL) sends the shop's stock to the
+    ' network, Inventario Completo (InventarioROL) shows it shop by shop.
+    <Test>
+    Public Sub SincronizzaReteMerceEInventarioCompleto()
+        Rete(Sub(principale, messaggi)
+                 Sqlite("Database.mdb", "INSERT INTO Table20 (CODICE,CampoA1,CampoA2,CampoA3,CampoN1,CampoN2) VALUES ('1','8001','M1','Montatura Rossa',3,1),('2','8002','M2','Lente Blu',5,1)")
+                 Premi(principale, "SincronizzaReteToolStripMenuItem")
+                 Premi(Modulo("SincronizzaROL"), "Button1")
+                 AttendiMessaggio(messaggi, "Sincronizzazione Terminata.")
+                 Assert.AreEqual("Negozio Roma|3|8001|Montatura Rossa" & vbLf & "Negozio Roma|5|8002|Lente Blu", LeggiRete("SELECT NomeLocale,Qt,CodBar,Descr FROM TAB1 ORDER BY CodBar"))
+
+                 Premi(principale, "InventarioCompletoToolStripMenuItem")
+                 Dim inventario As Form = Modulo("InventarioROL")
+                 Assert.AreEqual({"Tutti", "Negozio Roma"}, CType(Casella(inventario, "ComboBox1"), ComboBox).Items.Cast(Of String).ToArray())
+                 Premi(inventario, "Button1")
+                 Assert.AreEqual("Negozio Roma 3 8001 Montatura Rossa|Negozio Roma 5 8002 Lente Blu", String.Join("|", Griglia(inventario, "DataGridView1").Rows.Cast(Of DataGridViewRow).Select(Function(r) String.Join(" ", r.Cells(0).Value, r.Cells(2).Value, r.Cells(3).Value, r.Cells(5).Value))))
+             End Sub)
+    End Sub
+
+    ' Merce > Ricerca On Line > Cerca Merce nella Rete (CercaROL): the goods the network's shops have
+    ' sent, found by description.
+    <Test>
+    Public Sub CercaMerceNellaRete()
+        Rete(Sub(principale, messaggi)
+                 LeggiRete("INSERT INTO TAB1 (Qt,CodBar,Descr,NomeLocale,Data) VALUES (4,'8001','Montatura Rossa','Negozio Milano','2022-06-15'),(3,'8001','Montatura Rossa','Negozio Roma','2022-06-15'),(5,'8002','Lente Blu','Negozio Roma','2022-06-15')")
+                 Premi(principale, "CercaNellaReteToolStripMenuItem")
+                 Dim cerca As Form = Modulo("CercaROL")
+                 CType(Casella(cerca, "RadioButton2"), RadioButton).Checked = True
+                 Scrivi(cerca, "TextBox1", "rossa")
+                 Premi(cerca, "Button1")
+                 Assert.AreEqual("Negozio Milano 4 15/06/2022|Negozio Roma 3 15/06/2022", String.Join("|", Griglia(cerca, "DataGridView1").Rows.Cast(Of DataGridViewRow).Select(Function(r) String.Join(" ", r.Cells(0).Value, r.Cells(3).Value, r.Cells(4).Value))))
+             End Sub)
+    End Sub
+
+    ' Merce > Carico per Remoto (CaricoPerRemoto): goods sent to Negozio Milano, which loads them
+    ' when it connects to the network.
+    <Test>
+    Public Sub CaricoPerRemotoAUnAltroNegozio()
+        Rete(Sub(principale, messaggi)
+                 Sqlite("Database.mdb", "INSERT INTO Merce (CODBAR,CODINT,Campo1,Campo2,FornitoreNome) VALUES ('8001','M1','Montatura Rossa',45,'Lenti Srl')")
+                 ' The load's module check (ControlloIntegrità "Merce") belongs to the licence; the form is opened behind it.
+                 Dim carico As Form = Apri("CaricoPerRemoto")
+                 Assert.AreEqual({"Negozio Milano"}, CType(Casella(carico, "ComboBox1"), ComboBox).Items.Cast(Of String).ToArray())
+                 Scrivi(carico, "TextBox1", "8001")
+                 Premi(carico, "Button1")
+                 Assert.AreEqual("Montatura Rossa", Casella(carico, "TextBox2").Text)
+                 CType(Casella(carico, "NumericUpDown1"), NumericUpDown).Value = 2
+                 CType(Casella(carico, "ComboBox1"), ComboBox).SelectedIndex = 0
+                 Premi(carico, "Button2")
+                 Assert.AreEqual("Il carico è stato inviato a Negozio Milano.", messaggi.Last())
+                 Assert.AreEqual("8001|Montatura Rossa|Negozio Roma|Negozio Milano|2|0", LeggiRete("SELECT CODBAR,Campo1,Partenza,Destinazione,QTA,DownloadOL FROM CaricoPerRemotoOL1"))
+                 Assert.AreEqual("8001|Negozio Milano|2", Sqlite("Database.mdb", "SELECT CODBAR,Destinazione,QTA FROM CaricoPerRemoto"))
+                 Assert.AreEqual(1, Griglia(carico, "DataGridView1").RowCount)
+                 carico.Close()
+
+                 Collega(principale, "Negozio Milano")
+                 Assert.AreEqual(2, messaggi.Where(Function(m) m = "Collegamento Avvenuto.").Count(), String.Join(" / ", messaggi))
+                 Assert.AreEqual("1|1", LeggiRete("SELECT DownloadOL,Sincronizzazione FROM CaricoPerRemotoOL1"))
+                 Assert.AreEqual("8001|Montatura Rossa", Sqlite("Database.mdb", "SELECT CampoA1,CampoA3 FROM Table20"))
+             End Sub)
+    End Sub
+
+    ' Anagrafica On Line: Sincronizza Anagrafica (SincronizzaAOL) sends the shop's clients and their
+    ' glasses to the network; Anagrafica nella Rete (AnagraficaClientiOL) finds them.
+    <Test>
+    Public Sub SincronizzaAnagraficaEAnagraficaNellaRete()
+        Rete(Sub(principale, messaggi)
+                 Sqlite("Database.mdb", "INSERT INTO Anagrafica (RagioneSociale,Cognome,Nome,Tel2,DataNascita) VALUES ('','Rossi','Mario','06 111','1970-01-01 00:00:00'),('','Verdi','Luca','06 222','1980-01-01 00:00:00')")
+                 Sqlite("Database.mdb", "INSERT INTO Montature (Linea,Modello) VALUES ('Classica','C1')")
+                 Sqlite("Database.mdb", "INSERT INTO Occhiali (Cliente,Montatura,Data,ora,VENDUTO) SELECT ID,(SELECT ID FROM Montature),'2022-06-15 00:00:00','10','SI' FROM Anagrafica WHERE Cognome='Verdi'")
+                 Premi(principale, "SincronizzaAnagraficaToolStripMenuItem")
+                 RispondendoSi("Si vuole Sincronizzare", messaggi, Sub() Premi(Modulo("SincronizzaAOL"), "Button1"))
+                 AttendiMessaggio(messaggi, "Sincronizzazione Terminata.")
+                 Assert.AreEqual("Negozio Roma|Rossi|Mario" & vbLf & "Negozio Roma|Verdi|Luca", LeggiRete("SELECT NomeLocale,Cognome,Nome FROM AnagraficaOL1 ORDER BY Cognome"))
+                 Assert.AreEqual("Classica", LeggiRete("SELECT m.Linea FROM OcchialiOL1 o JOIN AnagraficaOL1 a ON a.ID=o.Cliente JOIN MontatureOL1 m ON m.ID=o.Montatura WHERE a.Cognome='Verdi'"))
+
+                 Premi(principale, "AnagraficaNellaReteToolStripMenuItem")
+                 Dim clienti As Form = Modulo("AnagraficaClientiOL")
+                 Scrivi(clienti, "TextBox1", "verdi")
+                 Premi(clienti, "Button1")
+                 Dim riga As DataGridViewRow = Griglia(clienti, "DataGridView1").Rows.Cast(Of DataGridViewRow).Single()
+                 Assert.AreEqual("Negozio Roma|Verdi|Luca|06 222", String.Join("|", riga.Cells(0).Value, riga.Cells(1).Value, riga.Cells(2).Value, riga.Cells(4).Value))
+             End Sub)
+    End Sub
+
+    ' A test of the shops' network: the program started and connected as Negozio Roma, then prova.
+    ' Mono's painting can meet the progress bars that the program's background workers set from
+    ' their own thread; such an error is recorded, not shown, and only it may occur.
+    Private Shared Sub Rete(ByVal prova As Action(Of Form, List(Of String)))
+        Dim messaggi As New List(Of String)
+        Dim errori As New List(Of String)
+        Dim registra As Threading.ThreadExceptionEventHandler = Sub(o, e) errori.Add(e.Exception.ToString())
+        AddHandler Application.ThreadException, registra
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Try
+            Using cn As New MySqlConnection("Data Source=127.0.0.1;User=ottica;Password=ottica;")
+                cn.Open()
+                Call New MySqlCommand("DROP DATABASE IF EXISTS rol", cn).ExecuteNonQuery()
+            End Using
+            EseguiStub("mariadb", "start")
+            LeggiRete("INSERT INTO TABRete (Nome,PasswordX,NomeLocale,IDRete) VALUES ('Rete Ottica','segreta','Negozio Roma',1),('Rete Ottica','segreta','Negozio Milano',1)")
+            Collega(principale, "Negozio Roma")
+            prova(principale, messaggi)
+        Finally
+            Esci(principale)
+            RemoveHandler Application.ThreadException, registra
+        End Try
+        Assert.IsEmpty(errori.Where(Function(e) Not e.Contains("GDI+")), String.Join(vbLf, errori))
+        Assert.IsFalse(IO.File.Exists(IO.Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+    End Sub
+
+    ' The shop connected through Anagrafica On Line > Seleziona Rete, as its user connects. The
+    ' network's settings come from the licence's module row (Table19 ROL, the maker's) and the
+    ' connection asks the internet check (the maker's site): the test sets what they would set
+    ' (the rol database of the tests, the check passed) and begins behind both.
+    Private Shared Sub Collega(ByVal principale As Form, ByVal negozio As String)
+        For Each impostazione As String() In {({"TextBoxDominioMySql", "127.0.0.1"}), ({"TextBoxDataBaseMySql", "rol"}), ({"TextBoxUserMySql", "ottica"}), ({"TextBoxPassMySql", "ottica"}), ({"TextBoxInternetCheck", "1"})}
+            Casella(principale, impostazione(0)).Text = impostazione(1)
+        Next
+        Premi(principale, "ToolStripMenuItem68")
+        Dim selezione As Form = Modulo("SelROL")
+        Scrivi(selezione, "TextBox1", "Rete Ottica", "TextBox2", "segreta", "TextBox3", negozio)
+        Premi(selezione, "Button1")
+        ' SelROL's worker makes the network's tables, loads what was sent to the shop, and closes it.
+        Attendi(Function() selezione.IsDisposed)
+        Casella(principale, "TextBoxInternetCheck").Text = "1"
+    End Sub
+
+    ' Waits, as Attendi, for a message box with testo; the messages so far tell why it did not come.
+    Private Shared Sub AttendiMessaggio(ByVal messaggi As List(Of String), ByVal testo As String)
+        For i As Integer = 1 To 3000
+            Application.DoEvents()
+            If messaggi.Contains(testo) Then Exit Sub
+            Threading.Thread.Sleep(20)
+        Next
+        Assert.Fail(testo & " not shown: " & String.Join(" / ", messaggi))
+    End Sub
+
+    ' While azione runs, the message boxes are recorded and answered here instead of by the answers
+    ' of Accedi, which take a question for a notice when it ends in one ("...molto tempo."): Yes to
+    ' the one that begins with testo, OK to the others.
+    Private Shared Sub RispondendoSi(ByVal testo As String, ByVal messaggi As List(Of String), ByVal azione As Action)
+        Dim risposte As Timer = GetType(Programma).GetField("Risponditore", Reflection.BindingFlags.Static Or Reflection.BindingFlags.NonPublic).GetValue(Nothing)
+        Dim timer As New Timer With {.Interval = 50}
+        AddHandler timer.Tick, Sub()
+                                   For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                                       If f.GetType().Name = "MessageBoxForm" AndAlso f.Visible Then
+                                           Dim domanda As String = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(f)
+                                           messaggi.Add(domanda)
+                                           f.DialogResult = If(domanda.StartsWith(testo), DialogResult.Yes, DialogResult.OK)
+                                       End If
+                                   Next
+                               End Sub
+        risposte.Stop()
+        timer.Start()
+        Try
+            azione()
+        Finally
+            timer.Stop()
+            risposte.Start()
+        End Try
+    End Sub
+
     ' A row of a list clicked, as its user clicks it.
     Private Shared Sub Clicca(ByVal griglia As DataGridView, ByVal riga As Integer)
         griglia.CurrentCell = griglia.Rows(riga).Cells(1)
@@ -378,8 +556,17 @@ Public Class Fornitori
     ' The rows of a query, on the Access file or on MariaDB: values joined by |, rows by newline.
     Private Shared Function Leggi(ByVal remoto As Boolean, ByVal sql As String) As String
         If Not remoto Then Return Sqlite("Database.mdb", Text.RegularExpressions.Regex.Replace(sql, "'(\d{4}-\d\d-\d\d)'", "'$1 00:00:00'"))
+        Return LeggiMySql("contabilita", sql)
+    End Function
+
+    ' The same on the network's database (rol).
+    Private Shared Function LeggiRete(ByVal sql As String) As String
+        Return LeggiMySql("rol", sql)
+    End Function
+
+    Private Shared Function LeggiMySql(ByVal database As String, ByVal sql As String) As String
         Dim righe As New List(Of String)
-        Using cn As New MySqlConnection("Data Source=127.0.0.1;Database=contabilita;User=ottica;Password=ottica;")
+        Using cn As New MySqlConnection("Data Source=127.0.0.1;Database=" & database & ";User=ottica;Password=ottica;Convert Zero Datetime=True")
             cn.Open()
             Using dr As MySqlDataReader = New MySqlCommand(sql, cn).ExecuteReader()
                 While dr.Read()

@@ -16,6 +16,8 @@ Public Class SelROL
     Dim avvio As Int32 = 0
     Dim IDRete As String = ""
     Dim NomeLocale As String = ""
+    ' What connetti reads from Principale for BackgroundWorker1, whose thread has a Principale of its own.
+    Dim StringaRete As String = ""
     Public WithEvents TCP00 As New System.Net.WebClient
 
     Private Sub SelROL_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -64,6 +66,7 @@ Public Class SelROL
             If Principale.TextBoxInternetCheck.Text = "1" And Connessione = True And (StatoInternet = 81 Or StatoInternet = 18 Or StatoInternet = 82 Or StatoInternet = 86) Then
                 Principale.ModuloRicercaOnLine()
                 objConnection2 = New MySqlConnection("Data Source=" & Principale.TextBoxDominioMySql.Text & ";Database=" & Principale.TextBoxDataBaseMySql.Text & ";User=" & Principale.TextBoxUserMySql.Text & ";Password=" & Principale.TextBoxPassMySql.Text & ";Connect Timeout=30;")
+                StringaRete = objConnection2.ConnectionString
                 GoTo avanti
             Else
                 MsgBox("Nessuna connessione Internet!", MsgBoxStyle.Critical)
@@ -313,6 +316,8 @@ avanti:
             End If
         End Try
         ProgressBar1.Value = ProgressBar1.Maximum
+        ' Back to the percent scale DoWork reports on (the columns above may be fewer than 50).
+        ProgressBar1.Maximum = 100
     End Sub
 
     Private Sub BackgroundWorker1_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker1.DoWork
@@ -527,14 +532,14 @@ avanti:
         ProgressBar2.Minimum = 0
         ProgressBar2.Maximum = 100
         ProgressBar2.Value = 0
-        Dim objConnection20Remoto As New MySqlConnection("Data Source=" & Principale.TextBoxDominioMySql.Text & ";Database=" & Principale.TextBoxDataBaseMySql.Text & ";User=" & Principale.TextBoxUserMySql.Text & ";Password=" & Principale.TextBoxPassMySql.Text & ";Connect Timeout=30;")
+        Dim objConnection20Remoto As New MySqlConnection(StringaRete)
         If objConnection2.State = ConnectionState.Closed Then
             objConnection2.Open()
         End If
         Dim strsql As Object
         strsql = "SELECT Count(*) FROM CaricoPerRemotoOL" & IDRete & " WHERE Destinazione=@Destinazione AND DownloadOL='0' AND Conferma='1'"
         Dim Comando As New MySqlCommand(strsql, objConnection2)
-        Comando.Parameters.AddWithValue("@Destinazione", Principale.TextBoxLocal.Text)
+        Comando.Parameters.AddWithValue("@Destinazione", NomeLocale)
         Dim DataReader As MySqlDataReader = Comando.ExecuteReader()
         DataReader.Read()
         Dim num As Int32 = DataReader.Item(0)
@@ -543,7 +548,7 @@ avanti:
             ProgressBar2.Maximum = num
             strsql = "SELECT * FROM CaricoPerRemotoOL" & IDRete & " WHERE Destinazione=@Destinazione AND DownloadOL='0' AND Conferma='1'"
             Dim comandoLista As New MySqlCommand(strsql, objConnection2)
-            comandoLista.Parameters.AddWithValue("@Destinazione", Principale.TextBoxLocal.Text)
+            comandoLista.Parameters.AddWithValue("@Destinazione", NomeLocale)
             Dim DataReader1 As MySqlDataReader = comandoLista.ExecuteReader()
             For cc = 0 To num - 1
                 DataReader1.Read()

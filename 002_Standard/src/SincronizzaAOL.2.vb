@@ -253,9 +253,71 @@ Partial Public Class SincronizzaAOL
     End Sub
 
 
+    ''' <summary>
+    ''' The sync that sincronizza starts: the online tables made to match the local ones, this shop's
+    ''' rows cleared from them, then every table copied again (RiempiOnLine: the clients first, whose
+    ''' online IDs the other tables point at).
+    ''' </summary>
+    Private Sub BackgroundWorker1_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker1.DoWork
+        Dim tabelle() As String = {"Anagrafica", "Scheda21Punti", "ProvaLAC1", "ProvaLAC2", "ProvaLAC3", "ProvaLAC4", "ProvaLAC5", "ProvaLAC6", "LentineScheda", "Visite", "Occhiali", "Montature", "LentiOcchialiDX", "LentiOcchialiSX", "DettaglioMontatura", "DettaglioLenteDX", "DettaglioLenteSX", "Privacy", "TessereFidelity"}
+        ProgressBar1.Maximum = tabelle.Length
+        For i As Integer = 0 To tabelle.Length - 1
+            ProvaCreaAOL(tabelle(i))
+            ProgressBar1.Value = i + 1
+        Next
+        azzeraOnLine()
+        RiempiOnLine()
+        avvio = 0
+        MsgBox("Sincronizzazione Terminata.")
+    End Sub
+
     Private Sub sincronizzaAnagraficaOnLine(ByVal NomeTabella As String)
+        sincronizzaConID(NomeTabella, IDCliente, ProgressBar3)
     End Sub
 
     Private Sub sincronizzaOcchialiOnLine(ByVal NomeTabella As String)
+        sincronizzaConID(NomeTabella, IDOcchiali, ProgressBar10)
     End Sub
+
+    ''' <summary>
+    ''' Every local row of NomeTabella copied to its online table (NomeLocale, IDLocale, then the
+    ''' local columns, the ID made by the server), as sincronizzaMontatureOnLine copies the frames; a
+    ''' client or frame column takes the online ID of its row, and each row's local and online ID stay
+    ''' in ID(riga, 1) and ID(riga, 2) for the tables that point at the row.
+    ''' </summary>
+    Private Sub sincronizzaConID(ByVal NomeTabella As String, ByVal ID(,) As Integer, ByVal barra As ProgressBar)
+        Dim righe As DataTable = LeggiRighe(objConnection, "SELECT * FROM " & NomeTabella)
+        Dim online As String = NomeTabella & "OL" & IDRete
+        Dim colonne As New List(Of String)
+        For Each colonna As DataColumn In LeggiRighe(objConnection2, "SELECT * FROM " & online & " WHERE 1=0").Columns
+            colonne.Add(colonna.ColumnName)
+        Next
+        Dim sql As String = "INSERT INTO " & online & " (" & String.Join(",", colonne) & ") VALUES (@p0,@p1,NULL," & Segnaposti(righe.Columns.Count - 1, 2) & ")"
+        barra.Maximum = Math.Max(righe.Rows.Count, 1)
+        For r As Integer = 0 To righe.Rows.Count - 1
+            Dim valori As New List(Of Object) From {NomeLocale}
+            For c As Integer = 0 To righe.Columns.Count - 1
+                Dim valore As Object = righe.Rows(r)(c)
+                Select Case righe.Columns(c).ColumnName
+                    Case "Cliente" : valore = IDOnLine(IDCliente, valore)
+                    Case "Montatura" : valore = IDOnLine(IDMontature, valore)
+                End Select
+                valori.Add(valore)
+            Next
+            EseguiComando(objConnection2, sql, valori.ToArray())
+            ID(r, 1) = righe.Rows(r)(0)
+            ID(r, 2) = LeggiValore(objConnection2, "SELECT MAX(ID) FROM " & online & " WHERE NomeLocale=@p0", NomeLocale)
+            barra.Value = r + 1
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' The online ID of a local row, from the pairs sincronizzaConID and sincronizzaMontatureOnLine keep.
+    ''' </summary>
+    Private Function IDOnLine(ByVal ID(,) As Integer, ByVal locale As Object) As Integer
+        For k As Integer = 0 To ID.GetUpperBound(0)
+            If ID(k, 1).ToString = locale.ToString Then Return ID(k, 2)
+        Next
+        Return 0
+    End Function
 End Class
