@@ -516,4 +516,132 @@ Partial Public Class AnagraficaClienti
 
         PrintPreviewDialog1.ShowDialog()
     End Sub
+
+    Private Sub PrintDocument3_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument3.PrintPage
+        ' Three address labels a page, one for each client of the list: name, street, CAP and city.
+        Dim Carattere As New Font("Arial", 12)
+        For Etichetta As Integer = 0 To 2
+            If RigheParziali >= DataGridView1.RowCount Then Exit For
+            Dim Nominativo As String = DataGridView1.Item(1, RigheParziali).Value
+            If Nominativo.Trim = "" Then Nominativo = DataGridView1.Item(2, RigheParziali).Value & " " & DataGridView1.Item(3, RigheParziali).Value
+            Dim Testo As String = Nominativo & vbCrLf & DataGridView1.Item(10, RigheParziali).Value & " " & DataGridView1.Item(11, RigheParziali).Value & vbCrLf &
+                DataGridView1.Item(12, RigheParziali).Value & " " & DataGridView1.Item(8, RigheParziali).Value & " " & DataGridView1.Item(9, RigheParziali).Value
+            e.Graphics.DrawString(Testo, Carattere, Brushes.Black, 100, 100 + Etichetta * 330)
+            RigheParziali += 1
+        Next
+        NumPagParzialeINT += 1
+        e.HasMorePages = NumPagParzialeINT < NumPagineINT
+        ' The last page puts the counters back, so a print started from the preview begins again.
+        If Not e.HasMorePages Then
+            RigheParziali = 0
+            NumPagParzialeINT = 0
+        End If
+    End Sub
+
+    Private Sub Button18_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button18.Click
+        Principale.Audio("Click")
+        clearlista()
+        riempilistaPerAnnoDiNascita()
+        EvidenziaLinea()
+    End Sub
+
+    ''' <summary>
+    ''' Lists the clients born from the year of NumericUpDown1 to the year of NumericUpDown2.
+    ''' </summary>
+    Private Sub riempilistaPerAnnoDiNascita()
+        On Error GoTo L0
+        If objConnection.State = ConnectionState.Closed Then objConnection.Open()
+        Dim Comando As New OleDbCommand("SELECT * FROM Anagrafica WHERE DataNascita>=? AND DataNascita<? ORDER BY Cognome,Nome", objConnection)
+        Comando.Parameters.AddWithValue("?", New Date(NumericUpDown1.Value, 1, 1))
+        Comando.Parameters.AddWithValue("?", New Date(NumericUpDown2.Value + 1, 1, 1))
+        Dim Lettore As OleDbDataReader = Comando.ExecuteReader()
+        While Lettore.Read()
+            DataGridView1.Rows.Add(Lettore(0), Lettore(1).ToString, Lettore(2).ToString, Lettore(3).ToString, Lettore(4).ToString, Lettore(21).ToString, Lettore(24).ToString,
+                Lettore(17).ToString, Lettore(12).ToString, Lettore(32).ToString, Lettore(13).ToString, Lettore(14).ToString, Lettore(15).ToString, Lettore(18).ToString)
+        End While
+        Lettore.Close()
+        If DataGridView1.RowCount > 1 Then
+            Label3.Text = DataGridView1.RowCount & " elementi trovati"
+        ElseIf DataGridView1.RowCount = 1 Then
+            Label3.Text = DataGridView1.RowCount & " elemento trovato"
+        Else
+            Label3.Text = "Nessun elemento trovato"
+            Button2.Enabled = False
+            Button3.Enabled = False
+            Button5.Enabled = False
+        End If
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
+L0:
+        If Err.Number <> 0 Then
+            MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
+            IO.File.AppendAllText(Application.StartupPath & "\Error.log", DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
+        End If
+    End Sub
+
+    Private Sub NumericUpDown1_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NumericUpDown1.ValueChanged
+        ' The first year is never after the second.
+        If NumericUpDown1.Value > NumericUpDown2.Value Then NumericUpDown1.Value = NumericUpDown2.Value
+    End Sub
+
+    Private Sub NumericUpDown2_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NumericUpDown2.ValueChanged
+        If NumericUpDown2.Value < NumericUpDown1.Value Then NumericUpDown2.Value = NumericUpDown1.Value
+    End Sub
+
+    Private Sub Button19_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button19.Click
+        ' The listed clients with a mobile number (column 6) become the cards of Rubrica.vcf.
+        Dim ElencoVCF As String = ""
+        For t As Integer = 0 To DataGridView1.RowCount - 1
+            Dim Nome As String = DataGridView1.Item(1, t).Value
+            If Nome = "" Then Nome = DataGridView1.Item(2, t).Value & " " & DataGridView1.Item(3, t).Value
+            If DataGridView1.Item(6, t).Value <> "" Then
+                ElencoVCF = ElencoVCF & "BEGIN:VCARD" & vbCrLf & "VERSION:2.1" & vbCrLf & "N:" & Nome & ";;;;" & vbCrLf & "FN:" & Nome & vbCrLf & "TEL;CELLULARE:" & DataGridView1.Item(6, t).Value & vbCrLf & "END:VCARD" & vbCrLf
+            End If
+        Next
+        If DataGridView1.RowCount = 0 Then
+            MsgBox("Elenco Vuoto!", MsgBoxStyle.Exclamation)
+        ElseIf ElencoVCF = "" Then
+            MsgBox("Nessun contatto visualizzato ha un numero di cellulare!", MsgBoxStyle.Exclamation)
+        ElseIf FolderBrowserDialog1.ShowDialog() = DialogResult.OK Then
+            IO.File.AppendAllText(FolderBrowserDialog1.SelectedPath & "\Rubrica.vcf", ElencoVCF)
+            MsgBox("File creato.", MsgBoxStyle.Information)
+        End If
+    End Sub
+
+    Private Sub Button20_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button20.Click
+        If MsgBox("Importando il contenuto di una rubrica telefonica si aggiungeranno i contatti della ribrica al Database" & vbNewLine & "Proseguire?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
+            ImportaVCF()
+            clearlista()
+            riempilista()
+        End If
+    End Sub
+
+    Private Sub ComboBox1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles ComboBox1.KeyPress, ComboBox2.KeyPress, ComboBox3.KeyPress
+        e.Handled = True
+    End Sub
+
+    ''' <summary>
+    ''' The values that the chosen detail (ComboBox2) takes on the lenses of the chosen side
+    ''' (ComboBox1) fill ComboBox3, from which the Lenti search takes its value.
+    ''' </summary>
+    Private Sub ComboBox1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox1.SelectedIndexChanged, ComboBox2.SelectedIndexChanged
+        If ComboBox1.Text = "" Or ComboBox2.Text = "" Then Exit Sub
+        ComboBox3.Items.Clear()
+        If objConnection.State = ConnectionState.Closed Then objConnection.Open()
+        Dim Colonna As String = ComboBox2.Text.Replace(" ", "")
+        Dim Lettore As OleDbDataReader = New OleDbCommand("SELECT DISTINCT " & Colonna & " FROM DettaglioLente" & ComboBox1.Text & " ORDER BY " & Colonna, objConnection).ExecuteReader()
+        While Lettore.Read()
+            ComboBox3.Items.Add(Lettore(0).ToString)
+        End While
+        Lettore.Close()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
+    End Sub
+
+    Private Sub ComboBox3_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox3.SelectedIndexChanged
+        TextBox2.Text = ComboBox3.Text
+    End Sub
+
+    Private Sub RadioButton23_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton23.CheckedChanged
+        Principale.Audio("Select")
+        Panel10.Visible = RadioButton23.Checked
+    End Sub
 End Class

@@ -22,7 +22,11 @@ Partial Class AnagraficaClienti
     'Non modificarla nell'editor del codice.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
-        Dim PanelGruppo1 As System.Windows.Forms.Panel = New System.Windows.Forms.Panel()
+        Dim DidascaliaDataOcchiale As System.Windows.Forms.Label = New System.Windows.Forms.Label()
+        Dim DidascaliaLente As System.Windows.Forms.Label = New System.Windows.Forms.Label()
+        Dim DidascaliaCampo As System.Windows.Forms.Label = New System.Windows.Forms.Label()
+        Dim DidascaliaValore As System.Windows.Forms.Label = New System.Windows.Forms.Label()
+        Dim DidascaliaGDPR As System.Windows.Forms.Label = New System.Windows.Forms.Label()
         Me.components = New System.ComponentModel.Container()
         Me.GroupBox3 = New System.Windows.Forms.GroupBox()
         Me.Panel3 = New System.Windows.Forms.Panel()
@@ -145,7 +149,6 @@ Partial Class AnagraficaClienti
         CType(Me.PictureBox1, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.GroupBox1.SuspendLayout()
         CType(Me.DataGridView1, System.ComponentModel.ISupportInitialize).BeginInit()
-        Me.GroupBox3.Controls.Add(Me.RadioButton23)
         Me.GroupBox3.Controls.Add(Me.RadioButton20)
         Me.GroupBox3.Controls.Add(Me.Panel3)
         Me.GroupBox3.Controls.Add(Me.Label8)
@@ -295,7 +298,7 @@ Partial Class AnagraficaClienti
         Me.PictureBox3.TabIndex = 367
         Me.PictureBox3.TabStop = False
         Me.Button9.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
-        Me.Button9.Location = New System.Drawing.Point(16, 213)
+        Me.Button9.Location = New System.Drawing.Point(0, 2)
         Me.Button9.Margin = New System.Windows.Forms.Padding(4)
         Me.Button9.Name = "Button9"
         Me.Button9.Size = New System.Drawing.Size(189, 43)
@@ -349,7 +352,7 @@ Partial Class AnagraficaClienti
         Me.Label2.BackColor = System.Drawing.Color.Transparent
         Me.Label2.Font = New System.Drawing.Font("Microsoft Sans Serif", 10.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Label2.ForeColor = System.Drawing.Color.Black
-        Me.Label2.Location = New System.Drawing.Point(20, 260)
+        Me.Label2.Location = New System.Drawing.Point(20, 310)
         Me.Label2.Margin = New System.Windows.Forms.Padding(4, 0, 4, 0)
         Me.Label2.Name = "Label2"
         Me.Label2.Size = New System.Drawing.Size(88, 20)
@@ -394,11 +397,13 @@ Partial Class AnagraficaClienti
         Me.Label3.AutoSize = True
         Me.Label3.BackColor = System.Drawing.Color.Transparent
         Me.Label3.ForeColor = System.Drawing.Color.Black
-        Me.Label3.Location = New System.Drawing.Point(124, 262)
+        Me.Label3.Location = New System.Drawing.Point(124, 312)
         Me.Label3.Margin = New System.Windows.Forms.Padding(4, 0, 4, 0)
         Me.Label3.Name = "Label3"
         Me.Label3.Size = New System.Drawing.Size(0, 17)
         Me.Label3.TabIndex = 386
+        Me.GroupBox2.Controls.Add(Me.RadioButton23)
+        Me.GroupBox2.Controls.Add(Me.NumericUpDown4)
         Me.GroupBox2.Controls.Add(Me.RadioButton22)
         Me.GroupBox2.Controls.Add(Me.RadioButton21)
         Me.GroupBox2.Controls.Add(Me.RadioButton24)
@@ -426,6 +431,7 @@ Partial Class AnagraficaClienti
         Me.Button11.Name = "Button11"
         Me.Button11.Size = New System.Drawing.Size(40, 37)
         Me.Button11.TabIndex = 382
+        Me.Button11.Text = "?"
         Me.Button11.UseVisualStyleBackColor = True
         Me.Label7.AutoSize = True
         Me.Label7.BackColor = System.Drawing.Color.FromArgb(CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer))
@@ -610,11 +616,11 @@ Partial Class AnagraficaClienti
         Me.DataGridView1.AllowUserToDeleteRows = False
         Me.DataGridView1.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
         Me.DataGridView1.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.Column1, Me.Column11, Me.Column2, Me.Column3, Me.Column8, Me.Column6, Me.Column7, Me.Column9, Me.Column4, Me.Column14, Me.Column5, Me.Column13, Me.Column12, Me.Column10})
-        Me.DataGridView1.Location = New System.Drawing.Point(16, 284)
+        Me.DataGridView1.Location = New System.Drawing.Point(16, 334)
         Me.DataGridView1.Margin = New System.Windows.Forms.Padding(4)
         Me.DataGridView1.Name = "DataGridView1"
         Me.DataGridView1.RowHeadersVisible = False
-        Me.DataGridView1.Size = New System.Drawing.Size(1387, 587)
+        Me.DataGridView1.Size = New System.Drawing.Size(1387, 537)
         Me.DataGridView1.TabIndex = 399
         Me.Column1.AutoSizeMode = System.Windows.Forms.DataGridViewAutoSizeColumnMode.DisplayedCells
         Me.Column1.HeaderText = "ID"
@@ -687,35 +693,48 @@ Partial Class AnagraficaClienti
         Me.Column10.Name = "Column10"
         Me.Column10.ReadOnly = True
         '
+        '
         'RadioButton20
         '
         Me.RadioButton20.AutoSize = True
         Me.RadioButton20.Location = New System.Drawing.Point(195, 20)
         Me.RadioButton20.Name = "RadioButton20"
+        Me.RadioButton20.TabIndex = 20
         Me.RadioButton20.Text = "Codice"
         Me.RadioButton20.UseVisualStyleBackColor = True
-        '
-        'RadioButton23
-        '
-        Me.RadioButton23.AutoSize = True
-        Me.RadioButton23.Location = New System.Drawing.Point(270, 20)
-        Me.RadioButton23.Name = "RadioButton23"
-        Me.RadioButton23.Text = "Lenti"
-        Me.RadioButton23.UseVisualStyleBackColor = True
         '
         'RadioButton24
         '
         Me.RadioButton24.AutoSize = True
-        Me.RadioButton24.Location = New System.Drawing.Point(190, 20)
+        Me.RadioButton24.Location = New System.Drawing.Point(17, 45)
         Me.RadioButton24.Name = "RadioButton24"
-        Me.RadioButton24.Text = "Ultimo"
+        Me.RadioButton24.TabIndex = 30
+        Me.RadioButton24.Text = "Ultimo acquisto entro il"
         Me.RadioButton24.UseVisualStyleBackColor = True
+        '
+        'NumericUpDown4
+        '
+        Me.NumericUpDown4.Location = New System.Drawing.Point(205, 43)
+        Me.NumericUpDown4.Name = "NumericUpDown4"
+        Me.NumericUpDown4.Size = New System.Drawing.Size(70, 22)
+        Me.NumericUpDown4.TabIndex = 31
+        Me.NumericUpDown4.Maximum = New Decimal(New Integer() {3000, 0, 0, 0})
+        '
+        'RadioButton23
+        '
+        Me.RadioButton23.AutoSize = True
+        Me.RadioButton23.Location = New System.Drawing.Point(285, 45)
+        Me.RadioButton23.Name = "RadioButton23"
+        Me.RadioButton23.TabIndex = 32
+        Me.RadioButton23.Text = "Lenti"
+        Me.RadioButton23.UseVisualStyleBackColor = True
         '
         'RadioButton21
         '
         Me.RadioButton21.AutoSize = True
         Me.RadioButton21.Location = New System.Drawing.Point(175, 103)
         Me.RadioButton21.Name = "RadioButton21"
+        Me.RadioButton21.TabIndex = 33
         Me.RadioButton21.Text = "Montatura"
         Me.RadioButton21.UseVisualStyleBackColor = True
         '
@@ -724,366 +743,396 @@ Partial Class AnagraficaClienti
         Me.RadioButton22.AutoSize = True
         Me.RadioButton22.Location = New System.Drawing.Point(270, 103)
         Me.RadioButton22.Name = "RadioButton22"
+        Me.RadioButton22.TabIndex = 34
         Me.RadioButton22.Text = "Data Occhiale"
         Me.RadioButton22.UseVisualStyleBackColor = True
         '
-        'RadioButton25
+        'Panel6
         '
-        Me.RadioButton25.AutoSize = True
-        Me.RadioButton25.Location = New System.Drawing.Point(4, 4)
-        Me.RadioButton25.Name = "RadioButton25"
-        Me.RadioButton25.TabIndex = 0
-        Me.RadioButton25.Text = "RadioButton25"
-        Me.RadioButton25.UseVisualStyleBackColor = True
-        '
-        'RadioButton26
-        '
-        Me.RadioButton26.AutoSize = True
-        Me.RadioButton26.Location = New System.Drawing.Point(154, 4)
-        Me.RadioButton26.Name = "RadioButton26"
-        Me.RadioButton26.TabIndex = 1
-        Me.RadioButton26.Text = "RadioButton26"
-        Me.RadioButton26.UseVisualStyleBackColor = True
-        '
-        'RadioButton27
-        '
-        Me.RadioButton27.AutoSize = True
-        Me.RadioButton27.Location = New System.Drawing.Point(304, 4)
-        Me.RadioButton27.Name = "RadioButton27"
-        Me.RadioButton27.TabIndex = 2
-        Me.RadioButton27.Text = "RadioButton27"
-        Me.RadioButton27.UseVisualStyleBackColor = True
-        '
-        'Label4
-        '
-        Me.Label4.AutoSize = True
-        Me.Label4.Location = New System.Drawing.Point(12, 959)
-        Me.Label4.Name = "Label4"
-        Me.Label4.TabIndex = 900
-        Me.Label4.Text = "Label4"
-        '
-        'Label5
-        '
-        Me.Label5.AutoSize = True
-        Me.Label5.Location = New System.Drawing.Point(162, 959)
-        Me.Label5.Name = "Label5"
-        Me.Label5.TabIndex = 901
-        Me.Label5.Text = "Label5"
-        '
-        'ComboBox1
-        '
-        Me.ComboBox1.Location = New System.Drawing.Point(312, 959)
-        Me.ComboBox1.Name = "ComboBox1"
-        Me.ComboBox1.Size = New System.Drawing.Size(140, 21)
-        Me.ComboBox1.TabIndex = 902
-        '
-        'ComboBox2
-        '
-        Me.ComboBox2.Location = New System.Drawing.Point(462, 959)
-        Me.ComboBox2.Name = "ComboBox2"
-        Me.ComboBox2.Size = New System.Drawing.Size(140, 21)
-        Me.ComboBox2.TabIndex = 903
-        '
-        'ComboBox3
-        '
-        Me.ComboBox3.Location = New System.Drawing.Point(612, 959)
-        Me.ComboBox3.Name = "ComboBox3"
-        Me.ComboBox3.Size = New System.Drawing.Size(140, 21)
-        Me.ComboBox3.TabIndex = 904
-        '
-        'DateTimePicker2
-        '
-        Me.DateTimePicker2.Location = New System.Drawing.Point(762, 959)
-        Me.DateTimePicker2.Name = "DateTimePicker2"
-        Me.DateTimePicker2.Size = New System.Drawing.Size(140, 20)
-        Me.DateTimePicker2.TabIndex = 905
-        '
-        'NumericUpDown1
-        '
-        Me.NumericUpDown1.Location = New System.Drawing.Point(912, 959)
-        Me.NumericUpDown1.Maximum = New Decimal(New Integer() {3000, 0, 0, 0})
-        Me.NumericUpDown1.Name = "NumericUpDown1"
-        Me.NumericUpDown1.Size = New System.Drawing.Size(140, 20)
-        Me.NumericUpDown1.TabIndex = 906
-        '
-        'NumericUpDown2
-        '
-        Me.NumericUpDown2.Location = New System.Drawing.Point(1062, 959)
-        Me.NumericUpDown2.Maximum = New Decimal(New Integer() {3000, 0, 0, 0})
-        Me.NumericUpDown2.Name = "NumericUpDown2"
-        Me.NumericUpDown2.Size = New System.Drawing.Size(140, 20)
-        Me.NumericUpDown2.TabIndex = 907
-        '
-        'NumericUpDown3
-        '
-        Me.NumericUpDown3.Location = New System.Drawing.Point(1212, 959)
-        Me.NumericUpDown3.Maximum = New Decimal(New Integer() {3000, 0, 0, 0})
-        Me.NumericUpDown3.Name = "NumericUpDown3"
-        Me.NumericUpDown3.Size = New System.Drawing.Size(140, 20)
-        Me.NumericUpDown3.TabIndex = 908
-        '
-        'NumericUpDown4
-        '
-        Me.NumericUpDown4.Location = New System.Drawing.Point(12, 988)
-        Me.NumericUpDown4.Maximum = New Decimal(New Integer() {3000, 0, 0, 0})
-        Me.NumericUpDown4.Name = "NumericUpDown4"
-        Me.NumericUpDown4.Size = New System.Drawing.Size(140, 20)
-        Me.NumericUpDown4.TabIndex = 909
-        '
-        'CheckBox17
-        '
-        Me.CheckBox17.AutoSize = True
-        Me.CheckBox17.Location = New System.Drawing.Point(162, 988)
-        Me.CheckBox17.Name = "CheckBox17"
-        Me.CheckBox17.TabIndex = 910
-        Me.CheckBox17.Text = "CheckBox17"
-        Me.CheckBox17.UseVisualStyleBackColor = True
+        Me.Panel6.Location = New System.Drawing.Point(16, 210)
+        Me.Panel6.Name = "Panel6"
+        Me.Panel6.Size = New System.Drawing.Size(360, 44)
+        Me.Panel6.TabIndex = 40
         '
         'CheckBox24
         '
         Me.CheckBox24.AutoSize = True
-        Me.CheckBox24.Location = New System.Drawing.Point(312, 988)
+        Me.CheckBox24.Location = New System.Drawing.Point(4, 12)
         Me.CheckBox24.Name = "CheckBox24"
-        Me.CheckBox24.TabIndex = 911
-        Me.CheckBox24.Text = "CheckBox24"
+        Me.CheckBox24.TabIndex = 0
+        Me.CheckBox24.Text = "Solo clienti inseriti nell'anno"
         Me.CheckBox24.UseVisualStyleBackColor = True
+        '
+        'NumericUpDown3
+        '
+        Me.NumericUpDown3.Location = New System.Drawing.Point(250, 10)
+        Me.NumericUpDown3.Name = "NumericUpDown3"
+        Me.NumericUpDown3.Size = New System.Drawing.Size(80, 22)
+        Me.NumericUpDown3.TabIndex = 1
+        Me.NumericUpDown3.Maximum = New Decimal(New Integer() {3000, 0, 0, 0})
+        '
+        'Panel8
+        '
+        Me.Panel8.Location = New System.Drawing.Point(384, 210)
+        Me.Panel8.Name = "Panel8"
+        Me.Panel8.Size = New System.Drawing.Size(411, 44)
+        Me.Panel8.TabIndex = 41
+        '
+        'DidascaliaDataOcchiale
+        '
+        DidascaliaDataOcchiale.AutoSize = True
+        DidascaliaDataOcchiale.Location = New System.Drawing.Point(4, 14)
+        DidascaliaDataOcchiale.Name = "DidascaliaDataOcchiale"
+        DidascaliaDataOcchiale.TabIndex = 0
+        DidascaliaDataOcchiale.Text = "Data Occhiale :"
+        '
+        'DateTimePicker2
+        '
+        Me.DateTimePicker2.Location = New System.Drawing.Point(110, 10)
+        Me.DateTimePicker2.Name = "DateTimePicker2"
+        Me.DateTimePicker2.Size = New System.Drawing.Size(150, 22)
+        Me.DateTimePicker2.TabIndex = 1
         '
         'CheckBoxDataOcchialeAnno
         '
         Me.CheckBoxDataOcchialeAnno.AutoSize = True
-        Me.CheckBoxDataOcchialeAnno.Location = New System.Drawing.Point(462, 988)
+        Me.CheckBoxDataOcchialeAnno.Location = New System.Drawing.Point(270, 12)
         Me.CheckBoxDataOcchialeAnno.Name = "CheckBoxDataOcchialeAnno"
-        Me.CheckBoxDataOcchialeAnno.TabIndex = 912
-        Me.CheckBoxDataOcchialeAnno.Text = "CheckBoxDataOcchialeAnno"
+        Me.CheckBoxDataOcchialeAnno.TabIndex = 2
+        Me.CheckBoxDataOcchialeAnno.Text = "Tutto l'anno"
         Me.CheckBoxDataOcchialeAnno.UseVisualStyleBackColor = True
         '
-        'Button12
+        'Panel10
         '
-        Me.Button12.Location = New System.Drawing.Point(612, 988)
-        Me.Button12.Name = "Button12"
-        Me.Button12.Size = New System.Drawing.Size(140, 23)
-        Me.Button12.TabIndex = 913
-        Me.Button12.Text = "Button12"
-        Me.Button12.UseVisualStyleBackColor = True
+        Me.Panel10.Location = New System.Drawing.Point(803, 210)
+        Me.Panel10.Name = "Panel10"
+        Me.Panel10.Size = New System.Drawing.Size(600, 44)
+        Me.Panel10.TabIndex = 42
+        Me.Panel10.Visible = False
         '
-        'Button13
+        'DidascaliaLente
         '
-        Me.Button13.Location = New System.Drawing.Point(762, 988)
-        Me.Button13.Name = "Button13"
-        Me.Button13.Size = New System.Drawing.Size(140, 23)
-        Me.Button13.TabIndex = 914
-        Me.Button13.Text = "Button13"
-        Me.Button13.UseVisualStyleBackColor = True
+        DidascaliaLente.AutoSize = True
+        DidascaliaLente.Location = New System.Drawing.Point(4, 14)
+        DidascaliaLente.Name = "DidascaliaLente"
+        DidascaliaLente.TabIndex = 0
+        DidascaliaLente.Text = "Lente :"
+        '
+        'ComboBox1
+        '
+        Me.ComboBox1.Location = New System.Drawing.Point(60, 10)
+        Me.ComboBox1.Name = "ComboBox1"
+        Me.ComboBox1.Size = New System.Drawing.Size(70, 24)
+        Me.ComboBox1.TabIndex = 1
+        '
+        'DidascaliaCampo
+        '
+        DidascaliaCampo.AutoSize = True
+        DidascaliaCampo.Location = New System.Drawing.Point(140, 14)
+        DidascaliaCampo.Name = "DidascaliaCampo"
+        DidascaliaCampo.TabIndex = 2
+        DidascaliaCampo.Text = "Dettaglio :"
+        '
+        'ComboBox2
+        '
+        Me.ComboBox2.Location = New System.Drawing.Point(220, 10)
+        Me.ComboBox2.Name = "ComboBox2"
+        Me.ComboBox2.Size = New System.Drawing.Size(140, 24)
+        Me.ComboBox2.TabIndex = 3
+        '
+        'DidascaliaValore
+        '
+        DidascaliaValore.AutoSize = True
+        DidascaliaValore.Location = New System.Drawing.Point(370, 14)
+        DidascaliaValore.Name = "DidascaliaValore"
+        DidascaliaValore.TabIndex = 4
+        DidascaliaValore.Text = "Valore :"
+        '
+        'ComboBox3
+        '
+        Me.ComboBox3.Location = New System.Drawing.Point(430, 10)
+        Me.ComboBox3.Name = "ComboBox3"
+        Me.ComboBox3.Size = New System.Drawing.Size(160, 24)
+        Me.ComboBox3.TabIndex = 5
+        '
+        'Panel4
+        '
+        Me.Panel4.Location = New System.Drawing.Point(16, 258)
+        Me.Panel4.Name = "Panel4"
+        Me.Panel4.Size = New System.Drawing.Size(1387, 48)
+        Me.Panel4.TabIndex = 43
         '
         'Button14
         '
-        Me.Button14.Location = New System.Drawing.Point(912, 988)
+        Me.Button14.Location = New System.Drawing.Point(197, 2)
         Me.Button14.Name = "Button14"
-        Me.Button14.Size = New System.Drawing.Size(140, 23)
-        Me.Button14.TabIndex = 915
-        Me.Button14.Text = "Button14"
+        Me.Button14.Size = New System.Drawing.Size(150, 43)
+        Me.Button14.TabIndex = 1
+        Me.Button14.Text = "SMS Marketing E-FReedom"
         Me.Button14.UseVisualStyleBackColor = True
         '
         'Button15
         '
-        Me.Button15.Location = New System.Drawing.Point(1062, 988)
+        Me.Button15.Location = New System.Drawing.Point(352, 2)
         Me.Button15.Name = "Button15"
-        Me.Button15.Size = New System.Drawing.Size(140, 23)
-        Me.Button15.TabIndex = 916
-        Me.Button15.Text = "Button15"
+        Me.Button15.Size = New System.Drawing.Size(130, 43)
+        Me.Button15.TabIndex = 2
+        Me.Button15.Text = "Ricarica SMS"
         Me.Button15.UseVisualStyleBackColor = True
         '
         'Button16
         '
-        Me.Button16.Location = New System.Drawing.Point(1212, 988)
+        Me.Button16.Location = New System.Drawing.Point(487, 2)
         Me.Button16.Name = "Button16"
-        Me.Button16.Size = New System.Drawing.Size(140, 23)
-        Me.Button16.TabIndex = 917
-        Me.Button16.Text = "Button16"
+        Me.Button16.Size = New System.Drawing.Size(43, 43)
+        Me.Button16.TabIndex = 3
+        Me.Button16.Text = "?"
         Me.Button16.UseVisualStyleBackColor = True
+        '
+        'Button13
+        '
+        Me.Button13.Location = New System.Drawing.Point(540, 2)
+        Me.Button13.Name = "Button13"
+        Me.Button13.Size = New System.Drawing.Size(170, 43)
+        Me.Button13.TabIndex = 4
+        Me.Button13.Text = "Invio ai clienti con APP Metodo"
+        Me.Button13.UseVisualStyleBackColor = True
+        '
+        'Button12
+        '
+        Me.Button12.Location = New System.Drawing.Point(715, 2)
+        Me.Button12.Name = "Button12"
+        Me.Button12.Size = New System.Drawing.Size(150, 43)
+        Me.Button12.TabIndex = 5
+        Me.Button12.Text = "Sito del Rivenditore"
+        Me.Button12.UseVisualStyleBackColor = True
         '
         'Button17
         '
-        Me.Button17.Location = New System.Drawing.Point(12, 1019)
+        Me.Button17.Location = New System.Drawing.Point(870, 2)
         Me.Button17.Name = "Button17"
-        Me.Button17.Size = New System.Drawing.Size(140, 23)
-        Me.Button17.TabIndex = 918
-        Me.Button17.Text = "Button17"
+        Me.Button17.Size = New System.Drawing.Size(120, 43)
+        Me.Button17.TabIndex = 6
+        Me.Button17.Text = "REGALI"
         Me.Button17.UseVisualStyleBackColor = True
+        '
+        'PictureBox8
+        '
+        Me.PictureBox8.Location = New System.Drawing.Point(995, 8)
+        Me.PictureBox8.Name = "PictureBox8"
+        Me.PictureBox8.Size = New System.Drawing.Size(32, 32)
+        Me.PictureBox8.TabIndex = 7
+        Me.PictureBox8.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.PictureBox8.Cursor = System.Windows.Forms.Cursors.Hand
+        '
+        'DidascaliaGDPR
+        '
+        DidascaliaGDPR.AutoSize = True
+        DidascaliaGDPR.Location = New System.Drawing.Point(1032, 16)
+        DidascaliaGDPR.Name = "DidascaliaGDPR"
+        DidascaliaGDPR.TabIndex = 8
+        DidascaliaGDPR.Text = "Regolamento GDPR (PDF)"
+        '
+        'Panel9
+        '
+        Me.Panel9.Location = New System.Drawing.Point(16, 955)
+        Me.Panel9.Name = "Panel9"
+        Me.Panel9.Size = New System.Drawing.Size(430, 48)
+        Me.Panel9.TabIndex = 44
+        '
+        'Label4
+        '
+        Me.Label4.AutoSize = True
+        Me.Label4.Location = New System.Drawing.Point(4, 15)
+        Me.Label4.Name = "Label4"
+        Me.Label4.TabIndex = 0
+        Me.Label4.Text = "Nati dal"
+        '
+        'NumericUpDown1
+        '
+        Me.NumericUpDown1.Location = New System.Drawing.Point(64, 12)
+        Me.NumericUpDown1.Name = "NumericUpDown1"
+        Me.NumericUpDown1.Size = New System.Drawing.Size(70, 22)
+        Me.NumericUpDown1.TabIndex = 1
+        Me.NumericUpDown1.Maximum = New Decimal(New Integer() {3000, 0, 0, 0})
+        '
+        'Label5
+        '
+        Me.Label5.AutoSize = True
+        Me.Label5.Location = New System.Drawing.Point(140, 15)
+        Me.Label5.Name = "Label5"
+        Me.Label5.TabIndex = 2
+        Me.Label5.Text = "al"
+        '
+        'NumericUpDown2
+        '
+        Me.NumericUpDown2.Location = New System.Drawing.Point(162, 12)
+        Me.NumericUpDown2.Name = "NumericUpDown2"
+        Me.NumericUpDown2.Size = New System.Drawing.Size(70, 22)
+        Me.NumericUpDown2.TabIndex = 3
+        Me.NumericUpDown2.Maximum = New Decimal(New Integer() {3000, 0, 0, 0})
         '
         'Button18
         '
-        Me.Button18.Location = New System.Drawing.Point(162, 1019)
+        Me.Button18.Location = New System.Drawing.Point(240, 2)
         Me.Button18.Name = "Button18"
-        Me.Button18.Size = New System.Drawing.Size(140, 23)
-        Me.Button18.TabIndex = 919
-        Me.Button18.Text = "Button18"
+        Me.Button18.Size = New System.Drawing.Size(185, 43)
+        Me.Button18.TabIndex = 4
+        Me.Button18.Text = "RICERCA PER ANNO DI NASCITA"
         Me.Button18.UseVisualStyleBackColor = True
         '
-        'Button19
+        'Panel11
         '
-        Me.Button19.Location = New System.Drawing.Point(312, 1019)
-        Me.Button19.Name = "Button19"
-        Me.Button19.Size = New System.Drawing.Size(140, 23)
-        Me.Button19.TabIndex = 920
-        Me.Button19.Text = "Button19"
-        Me.Button19.UseVisualStyleBackColor = True
+        Me.Panel11.Location = New System.Drawing.Point(452, 955)
+        Me.Panel11.Name = "Panel11"
+        Me.Panel11.Size = New System.Drawing.Size(620, 48)
+        Me.Panel11.TabIndex = 45
+        '
+        'RadioButton27
+        '
+        Me.RadioButton27.AutoSize = True
+        Me.RadioButton27.Location = New System.Drawing.Point(4, 4)
+        Me.RadioButton27.Name = "RadioButton27"
+        Me.RadioButton27.TabIndex = 0
+        Me.RadioButton27.Checked = True
+        Me.RadioButton27.Text = "Cognome Nome"
+        Me.RadioButton27.UseVisualStyleBackColor = True
+        '
+        'RadioButton26
+        '
+        Me.RadioButton26.AutoSize = True
+        Me.RadioButton26.Location = New System.Drawing.Point(4, 24)
+        Me.RadioButton26.Name = "RadioButton26"
+        Me.RadioButton26.TabIndex = 1
+        Me.RadioButton26.Text = "Nome Cognome"
+        Me.RadioButton26.UseVisualStyleBackColor = True
+        '
+        'RadioButton25
+        '
+        Me.RadioButton25.AutoSize = True
+        Me.RadioButton25.Location = New System.Drawing.Point(130, 4)
+        Me.RadioButton25.Name = "RadioButton25"
+        Me.RadioButton25.TabIndex = 2
+        Me.RadioButton25.Text = "Ragione Sociale"
+        Me.RadioButton25.UseVisualStyleBackColor = True
         '
         'Button20
         '
-        Me.Button20.Location = New System.Drawing.Point(462, 1019)
+        Me.Button20.Location = New System.Drawing.Point(270, 2)
         Me.Button20.Name = "Button20"
-        Me.Button20.Size = New System.Drawing.Size(140, 23)
-        Me.Button20.TabIndex = 921
-        Me.Button20.Text = "Button20"
+        Me.Button20.Size = New System.Drawing.Size(170, 43)
+        Me.Button20.TabIndex = 3
+        Me.Button20.Text = "IMPORTA RUBRICA TELEFONICA (VCF)"
         Me.Button20.UseVisualStyleBackColor = True
+        '
+        'Button19
+        '
+        Me.Button19.Location = New System.Drawing.Point(445, 2)
+        Me.Button19.Name = "Button19"
+        Me.Button19.Size = New System.Drawing.Size(170, 43)
+        Me.Button19.TabIndex = 4
+        Me.Button19.Text = "ESPORTA RUBRICA TELEFONICA (VCF)"
+        Me.Button19.UseVisualStyleBackColor = True
         '
         'Button21
         '
-        Me.Button21.Location = New System.Drawing.Point(612, 1019)
+        Me.Button21.Location = New System.Drawing.Point(1078, 955)
         Me.Button21.Name = "Button21"
-        Me.Button21.Size = New System.Drawing.Size(140, 23)
-        Me.Button21.TabIndex = 922
-        Me.Button21.Text = "Button21"
+        Me.Button21.Size = New System.Drawing.Size(160, 48)
+        Me.Button21.TabIndex = 46
+        Me.Button21.Text = "STAMPA ETICHETTE INDIRIZZI"
         Me.Button21.UseVisualStyleBackColor = True
         '
         'Button22
         '
-        Me.Button22.Location = New System.Drawing.Point(762, 1019)
+        Me.Button22.Location = New System.Drawing.Point(1243, 955)
         Me.Button22.Name = "Button22"
-        Me.Button22.Size = New System.Drawing.Size(140, 23)
-        Me.Button22.TabIndex = 923
-        Me.Button22.Text = "Button22"
+        Me.Button22.Size = New System.Drawing.Size(160, 48)
+        Me.Button22.TabIndex = 47
+        Me.Button22.Text = "ESPORTA ELENCO CONTATTI"
         Me.Button22.UseVisualStyleBackColor = True
         '
-        'PictureBox8
+        'CheckBox17
         '
-        Me.PictureBox8.Location = New System.Drawing.Point(912, 1019)
-        Me.PictureBox8.Name = "PictureBox8"
-        Me.PictureBox8.Size = New System.Drawing.Size(32, 32)
-        Me.PictureBox8.TabIndex = 924
-        Me.PictureBox8.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.CheckBox17.Name = "CheckBox17"
+        Me.CheckBox17.Visible = False
         '
         'Panel1
         '
-        Me.Panel1.Location = New System.Drawing.Point(1062, 1019)
         Me.Panel1.Name = "Panel1"
-        Me.Panel1.Size = New System.Drawing.Size(140, 40)
-        Me.Panel1.TabIndex = 925
+        Me.Panel1.Visible = False
         '
         'Panel2
         '
-        Me.Panel2.Location = New System.Drawing.Point(1212, 1019)
         Me.Panel2.Name = "Panel2"
-        Me.Panel2.Size = New System.Drawing.Size(140, 40)
-        Me.Panel2.TabIndex = 926
-        '
-        'Panel4
-        '
-        Me.Panel4.Location = New System.Drawing.Point(12, 1067)
-        Me.Panel4.Name = "Panel4"
-        Me.Panel4.Size = New System.Drawing.Size(140, 40)
-        Me.Panel4.TabIndex = 927
+        Me.Panel2.Visible = False
         '
         'Panel5
         '
-        Me.Panel5.Location = New System.Drawing.Point(162, 1067)
         Me.Panel5.Name = "Panel5"
-        Me.Panel5.Size = New System.Drawing.Size(140, 40)
-        Me.Panel5.TabIndex = 928
-        '
-        'Panel6
-        '
-        Me.Panel6.Location = New System.Drawing.Point(312, 1067)
-        Me.Panel6.Name = "Panel6"
-        Me.Panel6.Size = New System.Drawing.Size(140, 40)
-        Me.Panel6.TabIndex = 929
+        Me.Panel5.Visible = False
         '
         'Panel7
         '
-        Me.Panel7.Location = New System.Drawing.Point(462, 1067)
         Me.Panel7.Name = "Panel7"
-        Me.Panel7.Size = New System.Drawing.Size(140, 40)
-        Me.Panel7.TabIndex = 930
-        '
-        'Panel8
-        '
-        Me.Panel8.Location = New System.Drawing.Point(612, 1067)
-        Me.Panel8.Name = "Panel8"
-        Me.Panel8.Size = New System.Drawing.Size(140, 40)
-        Me.Panel8.TabIndex = 931
-        '
-        'Panel9
-        '
-        Me.Panel9.Location = New System.Drawing.Point(762, 1067)
-        Me.Panel9.Name = "Panel9"
-        Me.Panel9.Size = New System.Drawing.Size(140, 40)
-        Me.Panel9.TabIndex = 932
-        '
-        'Panel10
-        '
-        Me.Panel10.Location = New System.Drawing.Point(912, 1067)
-        Me.Panel10.Name = "Panel10"
-        Me.Panel10.Size = New System.Drawing.Size(140, 40)
-        Me.Panel10.TabIndex = 933
-        '
-        'Panel11
-        '
-        Me.Panel11.Location = New System.Drawing.Point(1062, 1067)
-        Me.Panel11.Name = "Panel11"
-        Me.Panel11.Size = New System.Drawing.Size(140, 40)
-        Me.Panel11.TabIndex = 934
-        '
-        'PanelGruppo1
-        '
-        PanelGruppo1.Location = New System.Drawing.Point(12, 1115)
-        PanelGruppo1.Name = "PanelGruppo1"
-        PanelGruppo1.Size = New System.Drawing.Size(458, 33)
-        PanelGruppo1.TabIndex = 935
-        PanelGruppo1.Controls.Add(Me.RadioButton25)
-        PanelGruppo1.Controls.Add(Me.RadioButton26)
-        PanelGruppo1.Controls.Add(Me.RadioButton27)
+        Me.Panel7.Visible = False
         '
         'OpenFileDialog1
         '
-        Me.OpenFileDialog1.FileName = "OpenFileDialog1"
+        Me.OpenFileDialog1.FileName = ""
+        '
+        'PrintDocument3
+        '
+        Me.PrintDocument3.DocumentName = "Etichette"
+        '
+        'AnagraficaClienti
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(8.0!, 16.0!)
+        Me.Panel6.Controls.Add(Me.CheckBox24)
+        Me.Panel6.Controls.Add(Me.NumericUpDown3)
+        Me.Panel8.Controls.Add(DidascaliaDataOcchiale)
+        Me.Panel8.Controls.Add(Me.DateTimePicker2)
+        Me.Panel8.Controls.Add(Me.CheckBoxDataOcchialeAnno)
+        Me.Panel10.Controls.Add(DidascaliaLente)
+        Me.Panel10.Controls.Add(Me.ComboBox1)
+        Me.Panel10.Controls.Add(DidascaliaCampo)
+        Me.Panel10.Controls.Add(Me.ComboBox2)
+        Me.Panel10.Controls.Add(DidascaliaValore)
+        Me.Panel10.Controls.Add(Me.ComboBox3)
+        Me.Panel4.Controls.Add(Me.Button9)
+        Me.Panel4.Controls.Add(Me.Button14)
+        Me.Panel4.Controls.Add(Me.Button15)
+        Me.Panel4.Controls.Add(Me.Button16)
+        Me.Panel4.Controls.Add(Me.Button13)
+        Me.Panel4.Controls.Add(Me.Button12)
+        Me.Panel4.Controls.Add(Me.Button17)
+        Me.Panel4.Controls.Add(Me.PictureBox8)
+        Me.Panel4.Controls.Add(DidascaliaGDPR)
+        Me.Panel9.Controls.Add(Me.Label4)
+        Me.Panel9.Controls.Add(Me.NumericUpDown1)
+        Me.Panel9.Controls.Add(Me.Label5)
+        Me.Panel9.Controls.Add(Me.NumericUpDown2)
+        Me.Panel9.Controls.Add(Me.Button18)
+        Me.Panel11.Controls.Add(Me.RadioButton27)
+        Me.Panel11.Controls.Add(Me.RadioButton26)
+        Me.Panel11.Controls.Add(Me.RadioButton25)
+        Me.Panel11.Controls.Add(Me.Button20)
+        Me.Panel11.Controls.Add(Me.Button19)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.AutoScroll = True
         Me.BackColor = System.Drawing.SystemColors.GradientInactiveCaption
-        Me.Controls.Add(Me.Button13)
-        Me.Controls.Add(Me.Panel4)
+        Me.ClientSize = New System.Drawing.Size(1420, 1010)
         Me.Controls.Add(Me.Panel6)
-        Me.Controls.Add(Me.Button15)
-        Me.Controls.Add(Me.Button16)
-        Me.Controls.Add(Me.Button17)
         Me.Controls.Add(Me.Panel8)
-        Me.Controls.Add(Me.PictureBox8)
-        Me.Controls.Add(Me.Button21)
-        Me.Controls.Add(Me.CheckBox17)
-        Me.Controls.Add(Me.Panel9)
-        Me.Controls.Add(Me.NumericUpDown1)
-        Me.Controls.Add(Me.NumericUpDown2)
         Me.Controls.Add(Me.Panel10)
-        Me.Controls.Add(Me.Label5)
-        Me.Controls.Add(Me.Label4)
-        Me.Controls.Add(Me.Button18)
-        Me.Controls.Add(Me.DateTimePicker2)
-        Me.Controls.Add(Me.ComboBox2)
-        Me.Controls.Add(Me.ComboBox1)
-        Me.Controls.Add(Me.ComboBox3)
-        Me.Controls.Add(Me.Button19)
-        Me.Controls.Add(Me.CheckBoxDataOcchialeAnno)
-        Me.Controls.Add(Me.NumericUpDown3)
-        Me.Controls.Add(Me.CheckBox24)
-        Me.Controls.Add(Me.NumericUpDown4)
-        Me.Controls.Add(Me.Button20)
+        Me.Controls.Add(Me.Panel4)
+        Me.Controls.Add(Me.Panel9)
         Me.Controls.Add(Me.Panel11)
-        Me.Controls.Add(PanelGruppo1)
+        Me.Controls.Add(Me.Button21)
         Me.Controls.Add(Me.Button22)
-        Me.Controls.Add(Me.Button14)
+        Me.Controls.Add(Me.CheckBox17)
         Me.Controls.Add(Me.Panel1)
         Me.Controls.Add(Me.Panel2)
-        Me.Controls.Add(Me.Button12)
         Me.Controls.Add(Me.Panel5)
         Me.Controls.Add(Me.Panel7)
         Me.Controls.Add(Me.DataGridView1)
@@ -1091,7 +1140,6 @@ Partial Class AnagraficaClienti
         Me.Controls.Add(Me.Button5)
         Me.Controls.Add(Me.GroupBox1)
         Me.Controls.Add(Me.GroupBox3)
-        Me.Controls.Add(Me.Button9)
         Me.Controls.Add(Me.Button8)
         Me.Controls.Add(Me.Button25)
         Me.Controls.Add(Me.DateTimePicker1)

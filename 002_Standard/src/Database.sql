@@ -799,10 +799,17 @@ CREATE TABLE [LentiOcchialiSX] (
   [Note4] TEXT COLLATE NOCASE
 );
 
+-- Frames of the glasses: the frame fields of the client card (SchedaCliente saves them with the glasses).
 CREATE TABLE [Montature] (
   [ID] INTEGER PRIMARY KEY AUTOINCREMENT,
   [Linea] TEXT COLLATE NOCASE,
-  [Modello] TEXT COLLATE NOCASE
+  [Modello] TEXT COLLATE NOCASE,
+  [Fornitore] TEXT COLLATE NOCASE,
+  [Calibro] TEXT COLLATE NOCASE,
+  [Ponte] TEXT COLLATE NOCASE,
+  [Colore] TEXT COLLATE NOCASE,
+  [Asta] TEXT COLLATE NOCASE,
+  [CodBar] TEXT COLLATE NOCASE
 );
 
 -- Diary: 11 Fatto, 12 Datafatto, 13-15 Campo4-6, 17 Cliente.

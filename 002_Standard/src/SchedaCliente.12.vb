@@ -543,6 +543,27 @@ errore:
     End Sub
 
 
+    ''' <summary>
+    ''' Looks up the barcode in TextBox84 in Merce and copies the solution's description and type into
+    ''' TextBox74 and TextBox75, from the positions the lens lookups read.
+    ''' </summary>
     Private Sub riempiSOLUZIONEdamerce()
+        On Error GoTo errore
+        If objConnection.State = ConnectionState.Closed Then objConnection.Open()
+        Dim comando As New System.Data.OleDb.OleDbCommand("SELECT * FROM Merce WHERE CODBAR=?", objConnection)
+        comando.Parameters.AddWithValue("@CODBAR", TextBox84.Text)
+        Dim reader As System.Data.OleDb.OleDbDataReader = comando.ExecuteReader()
+        If reader.Read() Then
+            TextBox74.Text = reader.Item(3).ToString
+            TextBox75.Text = reader.Item(5).ToString
+        ElseIf FineApertura = 1 Then
+            MsgBox("Soluzione non presente.", MsgBoxStyle.Exclamation)
+        End If
+        reader.Close()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
+        Exit Sub
+errore:
+        MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
+        System.IO.File.AppendAllText(Application.StartupPath & "\Error.log", DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & Now.Hour & ":" & Now.Minute & " - Error Number: " & Err.Number.ToString & " Line:" & Err.Erl.ToString & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
     End Sub
 End Class

@@ -572,12 +572,68 @@ Partial Public Class SchedaCliente
         Return val
     End Function
 
-    Private Sub caricalenteDX()
+    Private Sub caricalenteDX(Optional ByVal Scelta As String = "")
+        CaricaLenti(ComboBox3, "D", Scelta)
     End Sub
 
-    Private Sub caricalenteSX()
+    Private Sub caricalenteSX(Optional ByVal Scelta As String = "")
+        CaricaLenti(ComboBox4, "S", Scelta)
     End Sub
 
+    ''' <summary>
+    ''' Lists the lenses of one side of the glasses shown as "dd-MM-yyyy #ID", oldest first, and
+    ''' picks the one with ID Scelta, else the last.
+    ''' </summary>
+    Private Sub CaricaLenti(ByVal Elenco As ComboBox, ByVal Lato As String, ByVal Scelta As String)
+        Elenco.Items.Clear()
+        Elenco.Text = ""
+        If TextBox46.Text <> "" Then
+            If objConnection.State = ConnectionState.Closed Then objConnection.Open()
+            Dim Comando As New OleDbCommand("SELECT ID,Data FROM LentiOcchiali" & Lato & "X WHERE Occhiale=? ORDER BY Data,ID", objConnection)
+            Comando.Parameters.AddWithValue("?", TextBox46.Text)
+            Dim Lettore As OleDbDataReader = Comando.ExecuteReader()
+            While Lettore.Read()
+                Elenco.Items.Add(CDate(Lettore(1)).ToString("dd-MM-yyyy") & " #" & Lettore(0))
+                If Lettore(0).ToString = Scelta Then Elenco.SelectedIndex = Elenco.Items.Count - 1
+            End While
+            Lettore.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
+        End If
+        If Elenco.SelectedIndex < 0 And Elenco.Items.Count > 0 Then Elenco.SelectedIndex = Elenco.Items.Count - 1
+    End Sub
+
+    ''' <summary>
+    ''' The lenses chosen in ComboBox3 (DX) and ComboBox4 (SX): their IDs (TextBox47, TextBox48, for
+    ''' the lens details), dates and notes.
+    ''' </summary>
     Private Sub caricadatilenti()
+        For Each Lato As String In {"D", "S"}
+            Dim Elenco As ComboBox = If(Lato = "D", ComboBox3, ComboBox4)
+            Dim Numero As TextBox = If(Lato = "D", TextBox47, TextBox48)
+            Dim Nota As TextBox = If(Lato = "D", TextBox21, TextBox32)
+            If Elenco.SelectedIndex < 0 Then
+                Numero.Text = ""
+                Nota.Text = ""
+                Continue For
+            End If
+            Numero.Text = Elenco.Text.Substring(Elenco.Text.LastIndexOf("#") + 1)
+            If Lato = "D" Then IDlenteDX = Numero.Text Else IDlenteSX = Numero.Text
+            If objConnection.State = ConnectionState.Closed Then objConnection.Open()
+            Dim Comando As New OleDbCommand("SELECT Data,Note1,Note2,Note3,Note4 FROM LentiOcchiali" & Lato & "X WHERE ID=?", objConnection)
+            Comando.Parameters.AddWithValue("?", Numero.Text)
+            Dim Lettore As OleDbDataReader = Comando.ExecuteReader()
+            Lettore.Read()
+            Nota.Text = Lettore(1).ToString & Lettore(2).ToString & Lettore(3).ToString & Lettore(4).ToString
+            Dim Data As Date = Lettore(0)
+            Lettore.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
+            Dim Testo As String = Elenco.Text
+            If Lato = "D" Then DateTimePicker7.Value = Data Else DateTimePicker8.Value = Data
+            Elenco.Text = Testo
+        Next
+    End Sub
+
+    Private Sub ComboBox3_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox3.SelectedIndexChanged, ComboBox4.SelectedIndexChanged
+        caricadatilenti()
     End Sub
 End Class

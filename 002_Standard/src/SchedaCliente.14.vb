@@ -233,9 +233,76 @@ Partial Public Class SchedaCliente
     End Sub
 
 
+    ''' <summary>
+    ''' The right eye's grid put in the card's format and its diagram drawn again, after its values
+    ''' were changed from outside the grid (ADD, an instrument's import).
+    ''' </summary>
     Public Sub AggiornaTabellaDXVisita()
+        SuperControlloGrigliaD()
+        tabellaDXCarico()
     End Sub
 
     Public Sub AggiornaTabellaSXVisita()
+        SuperControlloGrigliaS()
+        tabellaSXCarico()
+    End Sub
+
+    Private Sub Button7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button7.Click
+        ' A new contact lens card: the fields emptied for SALVA NUOVA LAC.
+        Principale.Audio("Click")
+        For Each Casella As TextBox In {TextBox88, TextBox72, TextBox71, TextBox69, TextBox68, TextBox67, TextBox64, TextBox63, TextBox85, TextBox91,
+                                        TextBox87, TextBox61, TextBox60, TextBox58, TextBox57, TextBox56, TextBox53, TextBox52, TextBox86, TextBox92, TextBox73}
+            Casella.Text = ""
+        Next
+        DateTimePicker2.Value = Date.Today
+        DateTimePicker3.Value = Date.Today
+        NuovaLACAperta = 1
+    End Sub
+
+    Private Sub Button9_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button9.Click
+        Principale.Audio("Click")
+        ImmaginiCliente.Close()
+        ImmaginiCliente.MdiParent = Principale
+        ImmaginiCliente.Show()
+    End Sub
+
+    Private Sub Button45_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button45.Click
+        ' The contact lens card and the solutions (PrintDocument3), in the print preview.
+        Principale.Audio("Click")
+        PrintPreviewDialog1 = New PrintPreviewDialog
+        PrintPreviewDialog1.Document = PrintDocument3
+        If Principale.TextBox8.Text <> "" Then PrintPreviewDialog1.Document.PrinterSettings.PrinterName = Principale.TextBox8.Text
+        PrintPreviewDialog1.ShowDialog()
+    End Sub
+
+    Private Sub Button46_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button46.Click
+        Principale.Audio("Click")
+        ProveLAC.Close()
+        ProveLAC.MdiParent = Principale
+        ProveLAC.Show()
+    End Sub
+
+    Private Sub Button47_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button47.Click
+        Principale.Audio("Click")
+        LiquidiLAC.Close()
+        LiquidiLAC.MdiParent = Principale
+        LiquidiLAC.Show()
+    End Sub
+
+    Private Sub CheckBox17_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox17.CheckedChanged, CheckBox18.CheckedChanged, CheckBox19.CheckedChanged, CheckBox20.CheckedChanged, CheckBox21.CheckedChanged, CheckBox22.CheckedChanged
+        Principale.Audio("Select")
+    End Sub
+
+    Private Sub ComboBox16_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox16.SelectedIndexChanged
+        ' The solution of the type chosen.
+        riepiliquido()
+    End Sub
+
+    Private Sub TextBox52_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox52.TextChanged, TextBox53.TextChanged, TextBox56.TextChanged, TextBox60.TextChanged, TextBox61.TextChanged, TextBox63.TextChanged, TextBox64.TextChanged, TextBox67.TextChanged, TextBox71.TextChanged, TextBox72.TextChanged, TextBox85.TextChanged, TextBox86.TextChanged
+        NuovaLACAperta = 1
+    End Sub
+
+    Private Sub TextBox74_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox74.TextChanged, TextBox75.TextChanged
+        NuovaLiquidoAperta = 1
     End Sub
 End Class

@@ -8,7 +8,7 @@ Partial Public Class SchedaCliente
     ''' close and ends here, so later prompts, the sound, reopening the list and the cleanup below
     ''' never run.
     ''' </summary>
-    Private Sub SchedaCliente_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs)
+    Private Sub SchedaCliente_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
 
         If NuovaVisitaAperta = 1 Then
             If MsgBox("Attenzione! La visita non è stata salvata! Chiudere ugualmente?", MsgBoxStyle.YesNo) = vbNo Then
@@ -86,7 +86,7 @@ Partial Public Class SchedaCliente
     ''' Picks the customer ID from whichever screen opened this one, prepares the two prescription
     ''' grids, then runs the loaders and checks in a fixed order.
     ''' </summary>
-    Private Sub SchedaCliente_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub SchedaCliente_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         Principale.Audio("Open")
 
         ' If the code matches none of the cases, ID keeps whatever value it already had.
@@ -174,6 +174,9 @@ Partial Public Class SchedaCliente
 
         ControlloVisibileFatturazione()
 
+        ' The card is open: what the loaders put in the contact lens fields is not a change.
+        NuovaLACAperta = 0
+        FineApertura = 1
     End Sub
 
 End Class

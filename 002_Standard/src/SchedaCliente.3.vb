@@ -596,6 +596,217 @@ Partial Public Class SchedaCliente
 
 
 
+    ''' <summary>
+    ''' Lists the client's glasses in ComboBox1 as "date #ID", oldest first, IDocchiale holding their
+    ''' IDs index for index; the last ones are shown.
+    ''' </summary>
     Private Sub riempiocchiali()
+        If objConnection.State = ConnectionState.Closed Then objConnection.Open()
+        Dim Comando As New OleDbCommand("SELECT ID,Data FROM Occhiali WHERE Cliente=? ORDER BY Data,ID", objConnection)
+        Comando.Parameters.AddWithValue("?", ID)
+        Dim Lettore As OleDbDataReader = Comando.ExecuteReader()
+        Dim Elenco As New List(Of Integer)
+        ComboBox1.Items.Clear()
+        While Lettore.Read()
+            Elenco.Add(Lettore(0))
+            ComboBox1.Items.Add(CDate(Lettore(1)).ToShortDateString & " #" & Lettore(0))
+        End While
+        Lettore.Close()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
+        IDocchiale = Elenco.ToArray()
+        If ComboBox1.Items.Count > 0 Then
+            ComboBox1.SelectedIndex = ComboBox1.Items.Count - 1
+        Else
+            PulisciOcchiale()
+        End If
+        nuovoocchiale = 0
+        NuovaMontaturaAperta = 0
+    End Sub
+
+    ' The frame, the glasses and their lenses emptied, for new glasses or none.
+    Private Sub PulisciOcchiale()
+        CaricoOcchialiDaScheda = 1
+        For Each Casella As TextBox In {TextBox11, TextBox12, TextBox13, TextBox14, TextBox15, TextBox16, TextBox17, TextBox19, TextBox20, TextBox46, TextBox47, TextBox48, TextBox21, TextBox32}
+            Casella.Text = ""
+        Next
+        CaricoOcchialiDaScheda = 0
+        CheckBox23.Checked = False
+        ComboBox3.Items.Clear()
+        ComboBox4.Items.Clear()
+        ComboBox3.Text = ""
+        ComboBox4.Text = ""
+    End Sub
+
+    Private Sub ComboBox1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles ComboBox1.KeyPress, ComboBox3.KeyPress, ComboBox4.KeyPress
+        e.Handled = True
+    End Sub
+
+    ''' <summary>
+    ''' Shows the chosen glasses: their frame (Montature), date, notes and sale, then their lenses.
+    ''' </summary>
+    Private Sub ComboBox1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox1.SelectedIndexChanged
+        If ComboBox1.SelectedIndex < 0 Then Exit Sub
+        If objConnection.State = ConnectionState.Closed Then objConnection.Open()
+        Dim Comando As New OleDbCommand("SELECT * FROM Occhiali WHERE ID=?", objConnection)
+        Comando.Parameters.AddWithValue("?", IDocchiale(ComboBox1.SelectedIndex))
+        Dim Lettore As OleDbDataReader = Comando.ExecuteReader()
+        Lettore.Read()
+        Dim Montatura As Object = Lettore(2)
+        CaricoOcchialiDaScheda = 1
+        TextBox46.Text = Lettore(0)
+        TextBox20.Text = Lettore(5).ToString & Lettore(6).ToString & Lettore(7).ToString & Lettore(8).ToString
+        CheckBox23.Checked = Lettore(9).ToString = "SI"
+        Dim Data As Date = Lettore(3)
+        Lettore.Close()
+        Comando = New OleDbCommand("SELECT Fornitore,Linea,Modello,Calibro,Ponte,Colore,Asta,CodBar FROM Montature WHERE ID=?", objConnection)
+        Comando.Parameters.AddWithValue("?", Montatura)
+        Lettore = Comando.ExecuteReader()
+        Lettore.Read()
+        Dim Caselle() As TextBox = {TextBox11, TextBox12, TextBox13, TextBox14, TextBox15, TextBox16, TextBox17, TextBox19}
+        For i As Integer = 0 To 7
+            Caselle(i).Text = Lettore(i).ToString
+        Next
+        Lettore.Close()
+        CaricoOcchialiDaScheda = 0
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
+        Dim Testo As String = ComboBox1.Text
+        DateTimePicker6.Value = Data
+        ComboBox1.Text = Testo
+        nuovoocchiale = 0
+        caricalenteDX()
+        caricalenteSX()
+        caricadatilenti()
+    End Sub
+
+    Private Sub Button12_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button12.Click
+        Principale.Audio("Click")
+        ComboBox1.SelectedIndex = -1
+        ComboBox1.Text = ""
+        PulisciOcchiale()
+        DateTimePicker6.Value = Date.Today
+        nuovoocchiale = 1
+        NuovaMontaturaAperta = 1
+    End Sub
+
+    ''' <summary>
+    ''' Saves the glasses shown: new ones (NUOVO OCCHIALE) get their frame in Montature and their row
+    ''' in Occhiali, the ones chosen in ComboBox1 are written back.
+    ''' </summary>
+    Private Sub Button13_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button13.Click
+        Principale.Audio("Insert")
+        Dim Note(3) As String
+        For i As Integer = 0 To 3
+            Note(i) = If(TextBox20.Text.Length > 250 * i, TextBox20.Text.Substring(250 * i, Math.Min(250, TextBox20.Text.Length - 250 * i)), "")
+        Next
+        Dim Montatura() As Object = {TextBox11.Text, TextBox12.Text, TextBox13.Text, TextBox14.Text, TextBox15.Text, TextBox16.Text, TextBox17.Text, TextBox19.Text}
+        Dim Occhiale() As Object = {DateTimePicker6.Value.Date, Note(0), Note(1), Note(2), Note(3), If(CheckBox23.Checked, "SI", "NO")}
+        Dim Salvato As Integer
+        If objConnection.State = ConnectionState.Closed Then objConnection.Open()
+        If nuovoocchiale = 1 Or TextBox46.Text = "" Then
+            Parametri(New OleDbCommand("INSERT INTO Montature (Fornitore,Linea,Modello,Calibro,Ponte,Colore,Asta,CodBar) VALUES (?,?,?,?,?,?,?,?)", objConnection), Montatura).ExecuteNonQuery()
+            Dim IDMontatura As Integer = New OleDbCommand("SELECT MAX(ID) FROM Montature", objConnection).ExecuteScalar()
+            Dim Comando As OleDbCommand = Parametri(New OleDbCommand("INSERT INTO Occhiali (Data,Note1,Note2,Note3,Note4,VENDUTO,Cliente,Montatura,ora) VALUES (?,?,?,?,?,?,?,?,?)", objConnection), Occhiale)
+            Parametri(Comando, {ID, IDMontatura, Format(Now, "HH:mm")}).ExecuteNonQuery()
+            Salvato = New OleDbCommand("SELECT MAX(ID) FROM Occhiali", objConnection).ExecuteScalar()
+        Else
+            Salvato = TextBox46.Text
+            Dim Comando As OleDbCommand = Parametri(New OleDbCommand("UPDATE Montature SET Fornitore=?,Linea=?,Modello=?,Calibro=?,Ponte=?,Colore=?,Asta=?,CodBar=? WHERE ID IN (SELECT Montatura FROM Occhiali WHERE ID=?)", objConnection), Montatura)
+            Parametri(Comando, {Salvato}).ExecuteNonQuery()
+            Parametri(Parametri(New OleDbCommand("UPDATE Occhiali SET Data=?,Note1=?,Note2=?,Note3=?,Note4=?,VENDUTO=? WHERE ID=?", objConnection), Occhiale), {Salvato}).ExecuteNonQuery()
+        End If
+        Parametri(New OleDbCommand("INSERT INTO Operazioni (Data,Ora,Testo,Utente) VALUES (?,?,?,?)", objConnection), {CStr(Now.Date), Now.Hour & ":" & Now.Minute, "Salvati gli occhiali del " & DateTimePicker6.Value.Date & " del Cliente: " & TextBox1.Text & " " & TextBox2.Text, Principale.TextBox6.Text}).ExecuteNonQuery()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
+        riempiocchiali()
+        ComboBox1.SelectedIndex = Array.IndexOf(IDocchiale, Salvato)
+        MsgBox("I dati degli occhiali sono stati salvati.")
+    End Sub
+
+    ' The values added to the command's parameters, in order.
+    Private Function Parametri(ByVal Comando As OleDbCommand, ByVal Valori() As Object) As OleDbCommand
+        For Each Valore As Object In Valori
+            Comando.Parameters.AddWithValue("?", Valore)
+        Next
+        Return Comando
+    End Function
+
+    Private Sub Button14_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button14.Click
+        If ComboBox1.SelectedIndex < 0 Then Exit Sub
+        If MsgBox("Eliminare definitivamente gli occhiali " & ComboBox1.Text & "?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
+            Principale.Audio("Canc")
+            eliminaocchiali()
+            riempiocchiali()
+        End If
+    End Sub
+
+    ' NUOVA LENTE DX and SX: a lens of the glasses shown, saved by SALVA LENTE.
+    Private Sub Button15_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button15.Click, Button20.Click
+        Principale.Audio("Click")
+        If TextBox46.Text = "" Then
+            MsgBox("Salvare prima gli occhiali.", MsgBoxStyle.Exclamation)
+            Exit Sub
+        End If
+        If sender Is Button15 Then
+            ComboBox3.SelectedIndex = -1
+            ComboBox3.Text = ""
+            TextBox47.Text = ""
+            TextBox21.Text = ""
+            DateTimePicker7.Value = Date.Today
+            nuovalenteDX = 1
+            NuovaLENTEDXAperta = 1
+        Else
+            ComboBox4.SelectedIndex = -1
+            ComboBox4.Text = ""
+            TextBox48.Text = ""
+            TextBox32.Text = ""
+            DateTimePicker8.Value = Date.Today
+            nuovalenteSX = 1
+            NuovaLENTESXAperta = 1
+        End If
+    End Sub
+
+    Private Sub Button17_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button17.Click
+        SalvaLente("D")
+    End Sub
+
+    Private Sub Button24_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button24.Click
+        SalvaLente("S")
+    End Sub
+
+    ''' <summary>
+    ''' Saves the lens of one side (Lato "D" or "S") of the glasses shown in LentiOcchialiDX or SX:
+    ''' a new one after NUOVA LENTE, else the one chosen in its list.
+    ''' </summary>
+    Private Sub SalvaLente(ByVal Lato As String)
+        Principale.Audio("Insert")
+        If TextBox46.Text = "" Then
+            MsgBox("Salvare prima gli occhiali.", MsgBoxStyle.Exclamation)
+            Exit Sub
+        End If
+        Dim Nota As String = If(Lato = "D", TextBox21.Text, TextBox32.Text)
+        Dim Note(3) As String
+        For i As Integer = 0 To 3
+            Note(i) = If(Nota.Length > 250 * i, Nota.Substring(250 * i, Math.Min(250, Nota.Length - 250 * i)), "")
+        Next
+        Dim Valori() As Object = {If(Lato = "D", DateTimePicker7, DateTimePicker8).Value.Date, Note(0), Note(1), Note(2), Note(3)}
+        Dim Lente As String = If(Lato = "D", TextBox47.Text, TextBox48.Text)
+        If objConnection.State = ConnectionState.Closed Then objConnection.Open()
+        If Lente = "" Then
+            Parametri(Parametri(New OleDbCommand("INSERT INTO LentiOcchiali" & Lato & "X (Data,Note1,Note2,Note3,Note4,Occhiale) VALUES (?,?,?,?,?,?)", objConnection), Valori), {TextBox46.Text}).ExecuteNonQuery()
+            Lente = New OleDbCommand("SELECT MAX(ID) FROM LentiOcchiali" & Lato & "X", objConnection).ExecuteScalar()
+        Else
+            Parametri(Parametri(New OleDbCommand("UPDATE LentiOcchiali" & Lato & "X SET Data=?,Note1=?,Note2=?,Note3=?,Note4=? WHERE ID=?", objConnection), Valori), {Lente}).ExecuteNonQuery()
+        End If
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
+        If Lato = "D" Then
+            nuovalenteDX = 0
+            NuovaLENTEDXAperta = 0
+            caricalenteDX(Lente)
+        Else
+            nuovalenteSX = 0
+            NuovaLENTESXAperta = 0
+            caricalenteSX(Lente)
+        End If
+        caricadatilenti()
+        MsgBox("La lente è stata salvata.")
     End Sub
 End Class

@@ -436,15 +436,83 @@ Partial Public Class SchedaCliente
 
 
 
+    ' The columns of Visite that the visit fields fill, in the order of ValoriVisita.
+    Private Const ColonneVisita As String = "Cliente,Data,Oculista,ODX,ODY,OSX,OSY,Dominante," &
+        "SferaDL,CilindroDL,AsseDL,PrismaDL,BaseDL,SferaDM,CilindroDM,AsseDM,PrismaDM,BaseDM,SferaDV,CilindroDV,AsseDV,PrismaDV,BaseDV," &
+        "SferaSL,CilindroSL,AsseSL,PrismaSL,BaseSL,SferaSM,CilindroSM,AsseSM,PrismaSM,BaseSM,SferaSV,CilindroSV,AsseSV,PrismaSV,BaseSV," &
+        "Note1,Note2,Note3,Note4,ora,Dottore,VisusND,VisusMD,VisusLD,VisusNS,VisusMS,VisusLS,Lang,Ishihara,Convergenza,DIDL,DIDM,DIDV,DISL,DISM,DISV,DataControllo,Sistema,OcchioDominante"
+
+    ''' <summary>
+    ''' The visit on screen, as caricadativisita reads it back: the two grids row by row (far,
+    ''' intermediate, near), the notes in pieces of 250 characters.
+    ''' </summary>
+    Private Function ValoriVisita() As List(Of Object)
+        Dim Valori As New List(Of Object) From {ID, DateTimePicker5.Value.Date, If(CheckBox1.Checked, "SI", "NO"), ODX, ODY, OSX, OSY, If(RadioButton1.Checked, "D", If(RadioButton2.Checked, "S", ""))}
+        For Each Griglia As DataGridView In {DataGridView1, DataGridView2}
+            For r As Integer = 0 To 2
+                For c As Integer = 0 To 4
+                    Valori.Add(Griglia.Item(c, r).Value.ToString)
+                Next
+            Next
+        Next
+        For i As Integer = 0 To 3
+            Valori.Add(If(TextBox10.Text.Length > 250 * i, TextBox10.Text.Substring(250 * i, Math.Min(250, TextBox10.Text.Length - 250 * i)), ""))
+        Next
+        Valori.Add(Format(Now, "HH:mm"))
+        For Each Casella As TextBox In {TextBox79, TextBox25, TextBox24, TextBox23, TextBox26, TextBox27, TextBox28, TextBox29, TextBox30, TextBox31, TextBox36, TextBox37, TextBox38, TextBox41, TextBox40, TextBox39}
+            Valori.Add(Casella.Text)
+        Next
+        Valori.Add(DateTimePicker4.Value.Date)
+        Valori.Add(If(RadioButton4.Checked, "T", "I"))
+        Valori.Add(If(CheckBox21.Checked, 1, 0))
+        Return Valori
+    End Function
+
     Private Sub salvanuovavisita()
+        If objConnection.State = ConnectionState.Closed Then objConnection.Open()
+        Dim Valori As List(Of Object) = ValoriVisita()
+        Dim Comando As New OleDbCommand("INSERT INTO Visite (" & ColonneVisita & ") VALUES (" & String.Join(",", Valori.ConvertAll(Function(v) "?")) & ")", objConnection)
+        For Each Valore As Object In Valori
+            Comando.Parameters.AddWithValue("?", Valore)
+        Next
+        Comando.ExecuteNonQuery()
+        Comando = New OleDbCommand("INSERT INTO Operazioni (Data,Ora,Testo,Utente) VALUES (?,?,?,?)", objConnection)
+        Comando.Parameters.AddWithValue("?", CStr(Now.Date))
+        Comando.Parameters.AddWithValue("?", Now.Hour & ":" & Now.Minute)
+        Comando.Parameters.AddWithValue("?", "Inserita la visita del " & DateTimePicker5.Value.Date & " del Cliente: " & TextBox1.Text & " " & TextBox2.Text)
+        Comando.Parameters.AddWithValue("?", Principale.TextBox6.Text)
+        Comando.ExecuteNonQuery()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
+        nuovavisita = 0
     End Sub
 
     Private Sub salvamodifichevisita()
+        If objConnection.State = ConnectionState.Closed Then objConnection.Open()
+        Dim Valori As List(Of Object) = ValoriVisita()
+        Dim Comando As New OleDbCommand("UPDATE Visite SET " & String.Join("=?,", ColonneVisita.Split(","c)) & "=? WHERE ID=?", objConnection)
+        For Each Valore As Object In Valori
+            Comando.Parameters.AddWithValue("?", Valore)
+        Next
+        Comando.Parameters.AddWithValue("?", IDvisita)
+        Comando.ExecuteNonQuery()
+        Comando = New OleDbCommand("INSERT INTO Operazioni (Data,Ora,Testo,Utente) VALUES (?,?,?,?)", objConnection)
+        Comando.Parameters.AddWithValue("?", CStr(Now.Date))
+        Comando.Parameters.AddWithValue("?", Now.Hour & ":" & Now.Minute)
+        Comando.Parameters.AddWithValue("?", "Modificata la visita del " & DateTimePicker5.Value.Date & " del Cliente: " & TextBox1.Text & " " & TextBox2.Text)
+        Comando.Parameters.AddWithValue("?", Principale.TextBox6.Text)
+        Comando.ExecuteNonQuery()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
+        MsgBox("La visita è stata modificata.", MsgBoxStyle.Information)
     End Sub
 
+    ' The axis diagrams drawn again from the points of the visit loaded.
     Private Sub tabellaDXCarico()
+        PictureBox6.Image = PictureBox6.InitialImage
+        PictureBox6.Invalidate()
     End Sub
 
     Private Sub tabellaSXCarico()
+        PictureBox7.Image = PictureBox7.InitialImage
+        PictureBox7.Invalidate()
     End Sub
 End Class

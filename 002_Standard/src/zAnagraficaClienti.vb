@@ -238,7 +238,7 @@ L0:
         End If
     End Sub
 
-    Private Sub DataGridView1_CellContentDoubleClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
+    Private Sub DataGridView1_CellContentDoubleClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView1.CellContentDoubleClick
         If DataGridView1.CurrentRow.Index <= -1 Then
             Principale.TextSchedaCli.Text = "1"
             zSchedaCliente.Close()
@@ -341,10 +341,10 @@ L0:
         zModCliente.Show()
     End Sub
 
-    Private Sub DataGridView1_CellContentClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
+    Private Sub DataGridView1_CellContentClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView1.CellContentClick
     End Sub
 
-    Private Sub DataGridView1_SelectionChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub DataGridView1_SelectionChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataGridView1.SelectionChanged
         If DataGridView1.CurrentRow.Index <> DataGridView1.RowCount Then
             Button2.Enabled = True
             Button3.Enabled = True
@@ -356,7 +356,7 @@ L0:
         End If
     End Sub
 
-    Private Sub DataGridView1_CellDoubleClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
+    Private Sub DataGridView1_CellDoubleClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView1.CellDoubleClick
         If DataGridView1.CurrentRow.Index <> DataGridView1.RowCount Then
             Principale.TextSchedaCli.Text = "1"
             zSchedaCliente.Close()

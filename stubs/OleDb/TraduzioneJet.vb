@@ -197,6 +197,8 @@ Namespace Global.System.Data.OleDb
                     If TypeOf v Is Date Then Return TestoData(CDate(v))
                     Dim d As Date
                     If TypeOf v Is String AndAlso Date.TryParse(CStr(v), CultureInfo.CurrentCulture, DateTimeStyles.AllowWhiteSpaces, d) Then Return TestoData(d)
+                    ' Text the culture can't read as a date (12/14/2026 in Italy) is read as Jet reads a date, month first.
+                    If TypeOf v Is String AndAlso Date.TryParseExact(CStr(v), {"M/d/yyyy", "M/d/yyyy H:m:s"}, CultureInfo.InvariantCulture, DateTimeStyles.AllowWhiteSpaces, d) Then Return TestoData(d)
                     If TypeOf v Is Double Then Return TestoData(Date.FromOADate(CDbl(v)))
                 Case TipoJet.Intero, TipoJet.Corto, TipoJet.Byte, TipoJet.Doppio, TipoJet.Singolo, TipoJet.Valuta
                     Dim x As Double

@@ -630,7 +630,13 @@ CREATE TABLE IF NOT EXISTS `Misura` (
 CREATE TABLE IF NOT EXISTS `Montature` (
   `ID`      INT NOT NULL AUTO_INCREMENT PRIMARY KEY,
   `Linea`   VARCHAR(255),
-  `Modello` VARCHAR(255)
+  `Modello` VARCHAR(255),
+  `Fornitore` VARCHAR(255),
+  `Calibro` VARCHAR(255),
+  `Ponte`   VARCHAR(255),
+  `Colore`  VARCHAR(255),
+  `Asta`    VARCHAR(255),
+  `CodBar`  VARCHAR(255)
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
 
 CREATE TABLE IF NOT EXISTS `Movimenti` (
