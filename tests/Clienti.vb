@@ -66,6 +66,77 @@ Public Class Clienti
         Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
     End Sub
 
+    <Test>
+    Public Sub AnagraficaClientiStampaLeEtichetteEdEsportaIContatti()
+        Dim cartella As String = Path.Combine(Application.StartupPath, "Contatti")
+        If Directory.Exists(cartella) Then Directory.Delete(cartella, True)
+        Directory.CreateDirectory(cartella)
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Accedi(messaggi)
+        Dim pdf As String()
+        Try
+            Sqlite("Database.mdb", "INSERT INTO Anagrafica (RagioneSociale,Cognome,Nome,DataNascita,DomCitta,DomVia,DomN,DomCap,DomProvincia,Tel2,Cell1) VALUES " &
+                   "('','Rossi','Maria','1970-05-01 00:00:00','Firenze','Via Roma','3','50100','FI','055123','333123'),('Ottica Sole','','','1990-01-01 00:00:00','Prato','Via Po','1','59100','PO','','')")
+            Premi(principale, "ClientiToolStripMenuItem1")
+            Dim registro As Form = Modulo("AnagraficaClienti")
+            Attendi(Function() registro.Visible)
+            Assert.AreEqual(2, CType(Casella(registro, "DataGridView1"), DataGridView).RowCount)
+            pdf = StampaInPDF(Sub() Premi(registro, "Button21"))
+            CType(Casella(registro, "FolderBrowserDialog2"), FolderBrowserDialog).SelectedPath = cartella
+            ConDialoghi(Sub() Premi(registro, "Button22"))
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual("%PDF", Text.Encoding.ASCII.GetString(File.ReadAllBytes(pdf(0)), 0, 4))
+        Dim contatti As String = Directory.GetFiles(cartella, "Rubrica_*.xls").Single()
+        Assert.AreEqual({"Nome" & vbTab & "Cognome" & vbTab & "Cellulare" & vbTab & "Sesso" & vbTab & "Indirizzo" & vbTab & "Citta" & vbTab & "Provincia" & vbTab & "DataNascita" & vbTab & "Telefono" & vbTab & "Email" & vbTab & "Note" & vbTab & "SMSCompleanno",
+                         vbTab & vbTab & vbTab & vbTab & "Via Po" & vbTab & "Prato" & vbTab & "PO" & vbTab & vbTab & vbTab & vbTab & "Via Po, 1" & vbTab,
+                         "Maria" & vbTab & "Rossi" & vbTab & "333123" & vbTab & vbTab & "Via Roma" & vbTab & "Firenze" & vbTab & "FI" & vbTab & vbTab & "055123" & vbTab & vbTab & "Via Roma, 3" & vbTab},
+                        File.ReadAllLines(contatti).Take(3).ToArray())
+    End Sub
+
+    ' The PDFs that a print started by azione gives on the cups-pdf printer (stubs/print/setup).
+    Private Shared Function StampaInPDF(ByVal azione As Action) As String()
+        Dim cartella As String = Path.Combine(Application.StartupPath, "Stampe")
+        If Directory.Exists(cartella) Then Directory.Delete(cartella, True)
+        EseguiStub("print", "setup", """" & cartella & """")
+        ConDialoghi(azione)
+        Dim pdf As String() = {}
+        For i As Integer = 1 To 300
+            pdf = Directory.GetFiles(cartella, "*.pdf")
+            If pdf.Length > 0 Then Exit For
+            Threading.Thread.Sleep(200)
+        Next
+        Threading.Thread.Sleep(500)
+        Assert.IsNotEmpty(pdf, "PDF in " & cartella)
+        Return pdf
+    End Function
+
+    ' azione run with its dialogs answered as a user answers them: a print preview printed and
+    ' closed with the preview's own buttons, a folder or file dialog confirmed (OK) on what the
+    ' test set in it.
+    Private Shared Sub ConDialoghi(ByVal azione As Action)
+        Dim timer As New Timer With {.Interval = 100}
+        AddHandler timer.Tick, Sub()
+                                   For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                                       If Not f.Visible Then Continue For
+                                       If f.GetType().Name = "PrintPreviewDialog" Then
+                                           Dim pulsanti As ToolStripItemCollection = f.Controls.OfType(Of ToolStrip)().Single().Items
+                                           pulsanti("Stampa").PerformClick()
+                                           pulsanti("Chiudi").PerformClick()
+                                       ElseIf f.Modal AndAlso f.GetType().Assembly Is GetType(Form).Assembly AndAlso f.GetType().Name <> "MessageBoxForm" Then
+                                           f.DialogResult = DialogResult.OK
+                                       End If
+                                   Next
+                               End Sub
+        timer.Start()
+        Try
+            azione()
+        Finally
+            timer.Stop()
+        End Try
+    End Sub
+
     ' Boxes of the form filled as a user types them: name, text, name, text...
     Private Shared Sub Scrivi(ByVal form As Form, ByVal ParamArray valori() As String)
         For i As Integer = 0 To valori.Length - 1 Step 2

@@ -360,7 +360,7 @@ esci_qua:                       If TelCell <> "" Then If TelCell.Contains(":+39"
 
     ''' <summary>
     ''' Writes the grid as tab-separated text with an .xls extension and a fixed 12-column header.
-    ''' Grid columns 3, 2, 9, 5, 6, 13, 8, 10 and 11 fill the header fields in order. Sesso,
+    ''' Grid columns 3, 2, 6, 10, 8, 9, 5, 10 and 11 fill the header fields in order. Sesso,
     ''' DataNascita, Email and SMSCompleanno are always written empty.
     ''' </summary>
     Private Sub Button22_Click(sender As System.Object, e As System.EventArgs) Handles Button22.Click
@@ -387,7 +387,7 @@ esci_qua:                       If TelCell <> "" Then If TelCell.Contains(":+39"
                 For I = 0 To DataGridView1.RowCount - 1
                     Nome = DataGridView1.Item(3, I).Value
                     Cognome = DataGridView1.Item(2, I).Value
-                    Citta = DataGridView1.Item(6, I).Value
+                    Citta = DataGridView1.Item(8, I).Value
                     Datanascita = ""
                     ' The two note columns are joined with ", " only when both are non-empty.
                     If DataGridView1.Item(10, I).Value <> "" Then
@@ -399,11 +399,11 @@ esci_qua:                       If TelCell <> "" Then If TelCell.Contains(":+39"
                     Else
                         Note = ""
                     End If
-                    Tel = DataGridView1.Item(8, I).Value
-                    Cellulare = DataGridView1.Item(9, I).Value
+                    Tel = DataGridView1.Item(5, I).Value
+                    Cellulare = DataGridView1.Item(6, I).Value
                     Email = ""
-                    Indirizzo = DataGridView1.Item(5, I).Value
-                    Provincia = DataGridView1.Item(13, I).Value
+                    Indirizzo = DataGridView1.Item(10, I).Value
+                    Provincia = DataGridView1.Item(9, I).Value
                     SMSCompleanno = ""
                     Sesso = ""
                     stringocompleto = stringocompleto & Nome & vbTab & Cognome & vbTab & Cellulare & vbTab & Sesso & vbTab & Indirizzo & vbTab & Citta & vbTab & Provincia & vbTab & Datanascita & vbTab & Tel & vbTab & Email & vbTab & Note & vbTab & SMSCompleanno & vbCrLf

@@ -279,12 +279,13 @@ Partial Public Class SchedaCliente
     Dim DelLentiVarDX As Int32
     Dim DelLentiVarSX As Int32
     ''' <summary>
-    ''' Both connections are plain Dim fields. They are Nothing until code creates them, and since
-    ''' they are not WithEvents their StateChange and InfoMessage events cannot be handled through
-    ''' Handles clauses. Calling Open or Close on one that is still Nothing throws.
+    ''' Both connections are plain Dim fields, created with the form, and since they are not
+    ''' WithEvents their StateChange and InfoMessage events cannot be handled through Handles
+    ''' clauses.
     ''' </summary>
     Dim objConnection As New System.Data.OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Principale.TextBox5.Text & ";Persist Security Info=False")
-    Dim objConnection2 As System.Data.OleDb.OleDbConnection
+    ' The price lists (Listini) read by the frame lookup are in Upgrade.mdb.
+    Dim objConnection2 As New System.Data.OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Application.StartupPath & "\Upgrade.mdb;Persist Security Info=False")
     ''' <summary>
     ''' The record identifiers and flags below also start at 0 on every new instance of the form.
     ''' Any code that treats 0 as "not set" depends on this default.
