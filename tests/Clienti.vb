@@ -95,8 +95,164 @@ Public Class Clienti
                         File.ReadAllLines(contatti).Take(3).ToArray())
     End Sub
 
+    <Test>
+    Public Sub SchedaClienteSalvaDatiVisiteLACSoluzioniEOcchiali()
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Accedi(messaggi)
+        Try
+            Sqlite("Database.mdb", "INSERT INTO Anagrafica (RagioneSociale,Cognome,Nome,DataNascita,DomCitta,Tel2) VALUES ('','Rossi','Maria','1970-05-01 00:00:00','Firenze','055123')")
+            Dim scheda As Form = ApriScheda(principale)
+            ' Client data: SALVA writes them and gives the client a fidelity card.
+            Scrivi(scheda, "TextBox6", "333444555")
+            Premi(scheda, "Button2")
+            ' A new visit: far sphere of both eyes, near addition, a note; saved, modified, deleted.
+            Premi(scheda, "Button11")
+            Dim destro As DataGridView = Casella(scheda, "DataGridView1")
+            destro.Item(0, 0).Value = "-1,25"
+            CType(Casella(scheda, "DataGridView2"), DataGridView).Item(0, 0).Value = "-1,50"
+            Scrivi(scheda, "TextBox10", "Prima visita", "TextBox79", "Dott. Bianchi")
+            Premi(scheda, "Button3")
+            Assert.AreEqual("-1,25|-1,50|Prima visita|Dott. Bianchi|T", Sqlite("Database.mdb", "SELECT SferaDL,SferaSL,Note1,Dottore,Sistema FROM Visite"))
+            Assert.AreEqual("1", Sqlite("Database.mdb", "SELECT count(*) FROM Scadenzario WHERE VISITA=(SELECT ID FROM Visite)"))
+            Scrivi(scheda, "TextBox10", "Controllo")
+            Premi(scheda, "Button1")
+            Assert.AreEqual("Controllo", Sqlite("Database.mdb", "SELECT Note1 FROM Visite"))
+            Premi(scheda, "Button18")
+            Assert.AreEqual("0", Sqlite("Database.mdb", "SELECT count(*) FROM Visite"))
+            ' Contact lenses: a new card, the right lens copied to the left, saved.
+            Premi(scheda, "Button7")
+            Scrivi(scheda, "TextBox72", "Lentix", "TextBox71", "Mensile", "TextBox69", "-2,00")
+            Premi(scheda, "Button30")
+            Premi(scheda, "Button32")
+            Assert.AreEqual("Lentix|Mensile|-2,00|Lentix|Mensile|-2,00", Sqlite("Database.mdb", "SELECT ProduttoreD,ModelloD,SperaD,ProduttoreS,ModelloS,SperaS FROM LentineScheda"))
+            ' A solution for the lenses.
+            CType(Casella(scheda, "ComboBox16"), ComboBox).SelectedItem = "SOLUZIONE DISINFETTANTE"
+            Scrivi(scheda, "TextBox74", "Perossido", "TextBox75", "Flacone")
+            Premi(scheda, "Button39")
+            Assert.AreEqual("SOLUZIONE DISINFETTANTE|Perossido|Flacone", Sqlite("Database.mdb", "SELECT CODICE,CampoA2,CampoA3 FROM Table09 WHERE CampoA1=(SELECT ID FROM Anagrafica)"))
+            ' Glasses with their frame, and a right lens.
+            Premi(scheda, "Button12")
+            Scrivi(scheda, "TextBox11", "Ottica Sole", "TextBox12", "Classic", "TextBox13", "M12", "TextBox20", "Da vista")
+            Premi(scheda, "Button13")
+            Premi(scheda, "Button15")
+            Scrivi(scheda, "TextBox21", "Progressiva")
+            Premi(scheda, "Button17")
+            Assert.AreEqual("Classic|M12|Ottica Sole|Da vista|Progressiva", Sqlite("Database.mdb", "SELECT Linea,Modello,Fornitore,o.Note1,l.Note1 FROM Occhiali o JOIN Montature m ON o.Montatura=m.ID JOIN LentiOcchialiDX l ON l.Occhiale=o.ID"))
+            Assert.AreEqual(Sqlite("Database.mdb", "SELECT ID FROM LentiOcchialiDX"), Casella(scheda, "TextBox47").Text)
+            scheda.Close()
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual("055123|333444555", Sqlite("Database.mdb", "SELECT Tel2,Cell1 FROM Anagrafica"))
+        Assert.AreEqual("1", Sqlite("Database.mdb", "SELECT count(*) FROM TessereFidelity WHERE IDCliente=(SELECT ID FROM Anagrafica)"))
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+    End Sub
+
+    <Test>
+    Public Sub SchedaClienteStampaVisitaSchedaConformitaPrivacyELettera()
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Accedi(messaggi)
+        Dim pdf As String()
+        Try
+            Sqlite("Database.mdb", "INSERT INTO DatiFatture (ID,Nome,Via,N,CAP,Citta,Stato,Piva,CF,Reg,Logo) VALUES (0,'Ottica Sole','Via Roma','1','50100','Firenze','Italia','01234567890','','','')")
+            Sqlite("Database.mdb", "INSERT INTO Anagrafica (RagioneSociale,Cognome,Nome,DataNascita,DomCitta,Tel2) VALUES ('','Rossi','Maria','1970-05-01 00:00:00','Firenze','055123')")
+            Dim scheda As Form = ApriScheda(principale)
+            Premi(scheda, "Button11")
+            Premi(scheda, "Button3")
+            ' Each print as the card opens it: the visit, the card, the 93/42 conformity of the
+            ' glasses and of the contact lenses, a letter; then the privacy consent, answered Yes.
+            pdf = StampaInPDF(Sub()
+                                  For Each voce As String() In {New String() {"Button21", "Stampavisite", "Button1"}, New String() {"Button22", "StampaSchedaCliente", "Button1"},
+                                                                New String() {"Button23", "StampaConformita", "Button1"}, New String() {"Button52", "StampaconformitaLAC", "Button1"}}
+                                      Premi(scheda, voce(0))
+                                      Premi(Modulo(voce(1)), voce(2))
+                                      Modulo(voce(1)).Close()
+                                  Next
+                                  Premi(scheda, "Button36")
+                                  Dim lettera As Form = Modulo("Lettere")
+                                  Scrivi(lettera, "TextBox3", "Gentile cliente, le sue lenti sono pronte.")
+                                  Premi(lettera, "Button1")
+                                  Premi(scheda, "Button25")
+                              End Sub, 6)
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual("1", Sqlite("Database.mdb", "SELECT count(*) FROM Privacy"))
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+    End Sub
+
+    <Test>
+    Public Sub SchedaClienteDettagliCondizioni21PuntiEMail()
+        Dim posta As String = Path.Combine(Application.StartupPath, "PostaClienti")
+        If Directory.Exists(posta) Then Directory.Delete(posta, True)
+        Dim smtp As Process = Process.Start(New ProcessStartInfo("mono", """" & Path.Combine(Application.StartupPath, "Smtp.exe") & """ 25 """ & posta & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        smtp.StandardOutput.ReadLine() ' listening
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Accedi(messaggi)
+        Try
+            Sqlite("Database.mdb", "INSERT INTO DatiMail (ID,Mail,Mittente) VALUES (0,'negozio@ottica.example','Ottica Sole')")
+            Sqlite("Database.mdb", "INSERT INTO SMTP (ID,SMTP) VALUES (0,'127.0.0.1')")
+            Sqlite("Database.mdb", "INSERT INTO Anagrafica (RagioneSociale,Cognome,Nome,DataNascita,Mail1) VALUES ('','Rossi','Maria','1970-05-01 00:00:00','maria@example.org')")
+            Dim scheda As Form = ApriScheda(principale)
+            Premi(scheda, "Button12")
+            Scrivi(scheda, "TextBox12", "Classic", "TextBox13", "M12", "TextBox19", "8001234567895")
+            Premi(scheda, "Button13")
+            Premi(scheda, "Button15")
+            Premi(scheda, "Button17")
+            ' The details of the right lens and of the frame, saved from their forms.
+            Premi(scheda, "Button8")
+            Dim lente As Form = Modulo("DettagliLenteDX")
+            Scrivi(lente, "TextBox3", "Progressiva", "TextBox4", "Zeiss")
+            Premi(lente, "Button2")
+            lente.Close()
+            Premi(scheda, "Button29")
+            Premi(Modulo("DettagliMontatura"), "Button2")
+            Modulo("DettagliMontatura").Close()
+            ' The sale conditions show the client and the frame of the glasses.
+            Premi(scheda, "Button16")
+            Dim condizioni As Form = Modulo("CondizioniVendita")
+            Assert.AreEqual(Sqlite("Database.mdb", "SELECT ID FROM Anagrafica") & "|Rossi Maria|Classic M12|8001234567895",
+                            String.Join("|", {"TextBox4", "TextBox1", "TextBox3", "TextBox19"}.Select(Function(n) Casella(condizioni, n).Text)))
+            condizioni.Close()
+            ' The 21-point exam: its button shows only with the module (Table19 21P), so the form
+            ' is opened as the button opens it, behind that check.
+            Dim esame As Form = Apri("_21punti")
+            Scrivi(esame, "TextBox2", "+0,50", "TextBox22", "4 D")
+            Premi(esame, "Button1")
+            esame.Close()
+            ' An e-mail to the client, through the SMTP stand-in.
+            Premi(scheda, "Button19")
+            Dim mail As Form = Modulo("ScriviMail")
+            Assert.AreEqual("maria@example.org", Casella(mail, "TextBox4").Text)
+            Scrivi(mail, "TextBox6", "Occhiali pronti", "TextBox3", "Gli occhiali sono pronti.")
+            Premi(mail, "Button1")
+        Finally
+            Esci(principale)
+            smtp.Kill()
+        End Try
+        Assert.AreEqual("Progressiva|Zeiss", Sqlite("Database.mdb", "SELECT TipoLente,Fornitore FROM DettaglioLenteDX WHERE Lente=(SELECT ID FROM LentiOcchialiDX)"))
+        Assert.AreEqual("1", Sqlite("Database.mdb", "SELECT count(*) FROM DettaglioMontatura WHERE Occhiale=(SELECT ID FROM Occhiali)"))
+        Assert.AreEqual("+0,50|4 D", Sqlite("Database.mdb", "SELECT CampoA3,CampoA23 FROM Scheda21Punti WHERE CampoA1=(SELECT ID FROM Anagrafica)"))
+        Dim testo As String = File.ReadAllText(Directory.GetFiles(posta, "*.eml").Single())
+        StringAssert.Contains("To: maria@example.org", testo)
+        StringAssert.Contains("Subject: Occhiali pronti", testo)
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+    End Sub
+
+    ' The card of the first client of the register, opened as the user opens it: Anagrafiche >
+    ' Anagrafica Clienti, VISUALIZZA LA SCHEDA.
+    Private Shared Function ApriScheda(ByVal principale As Form) As Form
+        Programma.Premi(principale, "ClientiToolStripMenuItem1")
+        Dim registro As Form = Modulo("AnagraficaClienti")
+        Attendi(Function() registro.Visible)
+        Premi(registro, "Button5")
+        Dim scheda As Form = Modulo("SchedaCliente")
+        Attendi(Function() scheda.Visible)
+        Return scheda
+    End Function
+
     ' The PDFs that a print started by azione gives on the cups-pdf printer (stubs/print/setup).
-    Private Shared Function StampaInPDF(ByVal azione As Action) As String()
+    Private Shared Function StampaInPDF(ByVal azione As Action, Optional ByVal quanti As Integer = 1) As String()
         Dim cartella As String = Path.Combine(Application.StartupPath, "Stampe")
         If Directory.Exists(cartella) Then Directory.Delete(cartella, True)
         EseguiStub("print", "setup", """" & cartella & """")
@@ -104,11 +260,11 @@ Public Class Clienti
         Dim pdf As String() = {}
         For i As Integer = 1 To 300
             pdf = Directory.GetFiles(cartella, "*.pdf")
-            If pdf.Length > 0 Then Exit For
+            If pdf.Length >= quanti Then Exit For
             Threading.Thread.Sleep(200)
         Next
         Threading.Thread.Sleep(500)
-        Assert.IsNotEmpty(pdf, "PDF in " & cartella)
+        Assert.GreaterOrEqual(pdf.Length, quanti, "PDF in " & cartella)
         Return pdf
     End Function
 

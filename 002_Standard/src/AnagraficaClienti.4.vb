@@ -366,7 +366,7 @@ Partial Public Class AnagraficaClienti
         End If
     End Sub
 
-    Private Sub ExportFileMetodoAPP()
+    Friend Sub ExportFileMetodoAPP()
         If DataGridView1.RowCount > 0 Then
             Dim ContenutoFile As String = ""
             Dim NTel As String = ""

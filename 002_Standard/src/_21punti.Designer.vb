@@ -22,16 +22,539 @@ Partial Class _21punti
     'Non modificarla nell'editor del codice.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
+
+        Me.Label1 = New System.Windows.Forms.Label()
+        Me.TextBox1 = New System.Windows.Forms.TextBox()
+        Me.Label2 = New System.Windows.Forms.Label()
+        Me.DateTimePicker1 = New System.Windows.Forms.DateTimePicker()
+        Me.Label3 = New System.Windows.Forms.Label()
+        Me.TextBox2 = New System.Windows.Forms.TextBox()
+        Me.Label4 = New System.Windows.Forms.Label()
+        Me.TextBox3 = New System.Windows.Forms.TextBox()
+        Me.Label5 = New System.Windows.Forms.Label()
+        Me.TextBox4 = New System.Windows.Forms.TextBox()
+        Me.Label6 = New System.Windows.Forms.Label()
+        Me.TextBox5 = New System.Windows.Forms.TextBox()
+        Me.Label7 = New System.Windows.Forms.Label()
+        Me.TextBox6 = New System.Windows.Forms.TextBox()
+        Me.Label8 = New System.Windows.Forms.Label()
+        Me.TextBox7 = New System.Windows.Forms.TextBox()
+        Me.Label9 = New System.Windows.Forms.Label()
+        Me.TextBox8 = New System.Windows.Forms.TextBox()
+        Me.Label10 = New System.Windows.Forms.Label()
+        Me.TextBox9 = New System.Windows.Forms.TextBox()
+        Me.Label11 = New System.Windows.Forms.Label()
+        Me.TextBox10 = New System.Windows.Forms.TextBox()
+        Me.Label12 = New System.Windows.Forms.Label()
+        Me.TextBox11 = New System.Windows.Forms.TextBox()
+        Me.Label13 = New System.Windows.Forms.Label()
+        Me.TextBox12 = New System.Windows.Forms.TextBox()
+        Me.Label14 = New System.Windows.Forms.Label()
+        Me.TextBox13 = New System.Windows.Forms.TextBox()
+        Me.Label15 = New System.Windows.Forms.Label()
+        Me.TextBox14 = New System.Windows.Forms.TextBox()
+        Me.Label16 = New System.Windows.Forms.Label()
+        Me.TextBox15 = New System.Windows.Forms.TextBox()
+        Me.Label17 = New System.Windows.Forms.Label()
+        Me.TextBox16 = New System.Windows.Forms.TextBox()
+        Me.Label18 = New System.Windows.Forms.Label()
+        Me.TextBox17 = New System.Windows.Forms.TextBox()
+        Me.Label19 = New System.Windows.Forms.Label()
+        Me.TextBox18 = New System.Windows.Forms.TextBox()
+        Me.Label20 = New System.Windows.Forms.Label()
+        Me.TextBox19 = New System.Windows.Forms.TextBox()
+        Me.Label21 = New System.Windows.Forms.Label()
+        Me.TextBox20 = New System.Windows.Forms.TextBox()
+        Me.Label22 = New System.Windows.Forms.Label()
+        Me.TextBox21 = New System.Windows.Forms.TextBox()
+        Me.Label23 = New System.Windows.Forms.Label()
+        Me.TextBox22 = New System.Windows.Forms.TextBox()
+        Me.Label24 = New System.Windows.Forms.Label()
+        Me.TextBox23 = New System.Windows.Forms.TextBox()
+        Me.Button1 = New System.Windows.Forms.Button()
         Me.SuspendLayout()
+        '
+        'Label1
+        '
+        Me.Label1.AutoSize = True
+        Me.Label1.Location = New System.Drawing.Point(12, 15)
+        Me.Label1.Name = "Label1"
+        Me.Label1.TabIndex = 0
+        Me.Label1.Text = "Cliente"
+        '
+        'TextBox1
+        '
+        Me.TextBox1.Location = New System.Drawing.Point(72, 12)
+        Me.TextBox1.Name = "TextBox1"
+        Me.TextBox1.Size = New System.Drawing.Size(260, 20)
+        Me.TextBox1.TabIndex = 1
+        Me.TextBox1.ReadOnly = True
+        '
+        'Label2
+        '
+        Me.Label2.AutoSize = True
+        Me.Label2.Location = New System.Drawing.Point(340, 15)
+        Me.Label2.Name = "Label2"
+        Me.Label2.TabIndex = 2
+        Me.Label2.Text = "Data"
+        '
+        'DateTimePicker1
+        '
+        Me.DateTimePicker1.Location = New System.Drawing.Point(375, 12)
+        Me.DateTimePicker1.Name = "DateTimePicker1"
+        Me.DateTimePicker1.Size = New System.Drawing.Size(110, 20)
+        Me.DateTimePicker1.TabIndex = 3
+        Me.DateTimePicker1.Format = System.Windows.Forms.DateTimePickerFormat.Short
+        '
+        'Label3
+        '
+        Me.Label3.AutoSize = True
+        Me.Label3.Location = New System.Drawing.Point(12, 47)
+        Me.Label3.Name = "Label3"
+        Me.Label3.TabIndex = 4
+        Me.Label3.Text = "Punto 1"
+        '
+        'TextBox2
+        '
+        Me.TextBox2.Location = New System.Drawing.Point(77, 44)
+        Me.TextBox2.Name = "TextBox2"
+        Me.TextBox2.Size = New System.Drawing.Size(160, 20)
+        Me.TextBox2.TabIndex = 5
+        '
+        'Label4
+        '
+        Me.Label4.AutoSize = True
+        Me.Label4.Location = New System.Drawing.Point(12, 72)
+        Me.Label4.Name = "Label4"
+        Me.Label4.TabIndex = 6
+        Me.Label4.Text = "Punto 2"
+        '
+        'TextBox3
+        '
+        Me.TextBox3.Location = New System.Drawing.Point(77, 69)
+        Me.TextBox3.Name = "TextBox3"
+        Me.TextBox3.Size = New System.Drawing.Size(160, 20)
+        Me.TextBox3.TabIndex = 7
+        '
+        'Label5
+        '
+        Me.Label5.AutoSize = True
+        Me.Label5.Location = New System.Drawing.Point(12, 97)
+        Me.Label5.Name = "Label5"
+        Me.Label5.TabIndex = 8
+        Me.Label5.Text = "Punto 3"
+        '
+        'TextBox4
+        '
+        Me.TextBox4.Location = New System.Drawing.Point(77, 94)
+        Me.TextBox4.Name = "TextBox4"
+        Me.TextBox4.Size = New System.Drawing.Size(160, 20)
+        Me.TextBox4.TabIndex = 9
+        '
+        'Label6
+        '
+        Me.Label6.AutoSize = True
+        Me.Label6.Location = New System.Drawing.Point(12, 122)
+        Me.Label6.Name = "Label6"
+        Me.Label6.TabIndex = 10
+        Me.Label6.Text = "Punto 4"
+        '
+        'TextBox5
+        '
+        Me.TextBox5.Location = New System.Drawing.Point(77, 119)
+        Me.TextBox5.Name = "TextBox5"
+        Me.TextBox5.Size = New System.Drawing.Size(160, 20)
+        Me.TextBox5.TabIndex = 11
+        '
+        'Label7
+        '
+        Me.Label7.AutoSize = True
+        Me.Label7.Location = New System.Drawing.Point(12, 147)
+        Me.Label7.Name = "Label7"
+        Me.Label7.TabIndex = 12
+        Me.Label7.Text = "Punto 5"
+        '
+        'TextBox6
+        '
+        Me.TextBox6.Location = New System.Drawing.Point(77, 144)
+        Me.TextBox6.Name = "TextBox6"
+        Me.TextBox6.Size = New System.Drawing.Size(160, 20)
+        Me.TextBox6.TabIndex = 13
+        '
+        'Label8
+        '
+        Me.Label8.AutoSize = True
+        Me.Label8.Location = New System.Drawing.Point(12, 172)
+        Me.Label8.Name = "Label8"
+        Me.Label8.TabIndex = 14
+        Me.Label8.Text = "Punto 6"
+        '
+        'TextBox7
+        '
+        Me.TextBox7.Location = New System.Drawing.Point(77, 169)
+        Me.TextBox7.Name = "TextBox7"
+        Me.TextBox7.Size = New System.Drawing.Size(160, 20)
+        Me.TextBox7.TabIndex = 15
+        '
+        'Label9
+        '
+        Me.Label9.AutoSize = True
+        Me.Label9.Location = New System.Drawing.Point(12, 197)
+        Me.Label9.Name = "Label9"
+        Me.Label9.TabIndex = 16
+        Me.Label9.Text = "Punto 7"
+        '
+        'TextBox8
+        '
+        Me.TextBox8.Location = New System.Drawing.Point(77, 194)
+        Me.TextBox8.Name = "TextBox8"
+        Me.TextBox8.Size = New System.Drawing.Size(160, 20)
+        Me.TextBox8.TabIndex = 17
+        '
+        'Label10
+        '
+        Me.Label10.AutoSize = True
+        Me.Label10.Location = New System.Drawing.Point(12, 222)
+        Me.Label10.Name = "Label10"
+        Me.Label10.TabIndex = 18
+        Me.Label10.Text = "Punto 8"
+        '
+        'TextBox9
+        '
+        Me.TextBox9.Location = New System.Drawing.Point(77, 219)
+        Me.TextBox9.Name = "TextBox9"
+        Me.TextBox9.Size = New System.Drawing.Size(160, 20)
+        Me.TextBox9.TabIndex = 19
+        '
+        'Label11
+        '
+        Me.Label11.AutoSize = True
+        Me.Label11.Location = New System.Drawing.Point(12, 247)
+        Me.Label11.Name = "Label11"
+        Me.Label11.TabIndex = 20
+        Me.Label11.Text = "Punto 9"
+        '
+        'TextBox10
+        '
+        Me.TextBox10.Location = New System.Drawing.Point(77, 244)
+        Me.TextBox10.Name = "TextBox10"
+        Me.TextBox10.Size = New System.Drawing.Size(160, 20)
+        Me.TextBox10.TabIndex = 21
+        '
+        'Label12
+        '
+        Me.Label12.AutoSize = True
+        Me.Label12.Location = New System.Drawing.Point(12, 272)
+        Me.Label12.Name = "Label12"
+        Me.Label12.TabIndex = 22
+        Me.Label12.Text = "Punto 10"
+        '
+        'TextBox11
+        '
+        Me.TextBox11.Location = New System.Drawing.Point(77, 269)
+        Me.TextBox11.Name = "TextBox11"
+        Me.TextBox11.Size = New System.Drawing.Size(160, 20)
+        Me.TextBox11.TabIndex = 23
+        '
+        'Label13
+        '
+        Me.Label13.AutoSize = True
+        Me.Label13.Location = New System.Drawing.Point(12, 297)
+        Me.Label13.Name = "Label13"
+        Me.Label13.TabIndex = 24
+        Me.Label13.Text = "Punto 11"
+        '
+        'TextBox12
+        '
+        Me.TextBox12.Location = New System.Drawing.Point(77, 294)
+        Me.TextBox12.Name = "TextBox12"
+        Me.TextBox12.Size = New System.Drawing.Size(160, 20)
+        Me.TextBox12.TabIndex = 25
+        '
+        'Label14
+        '
+        Me.Label14.AutoSize = True
+        Me.Label14.Location = New System.Drawing.Point(262, 47)
+        Me.Label14.Name = "Label14"
+        Me.Label14.TabIndex = 26
+        Me.Label14.Text = "Punto 12"
+        '
+        'TextBox13
+        '
+        Me.TextBox13.Location = New System.Drawing.Point(327, 44)
+        Me.TextBox13.Name = "TextBox13"
+        Me.TextBox13.Size = New System.Drawing.Size(160, 20)
+        Me.TextBox13.TabIndex = 27
+        '
+        'Label15
+        '
+        Me.Label15.AutoSize = True
+        Me.Label15.Location = New System.Drawing.Point(262, 72)
+        Me.Label15.Name = "Label15"
+        Me.Label15.TabIndex = 28
+        Me.Label15.Text = "Punto 13"
+        '
+        'TextBox14
+        '
+        Me.TextBox14.Location = New System.Drawing.Point(327, 69)
+        Me.TextBox14.Name = "TextBox14"
+        Me.TextBox14.Size = New System.Drawing.Size(160, 20)
+        Me.TextBox14.TabIndex = 29
+        '
+        'Label16
+        '
+        Me.Label16.AutoSize = True
+        Me.Label16.Location = New System.Drawing.Point(262, 97)
+        Me.Label16.Name = "Label16"
+        Me.Label16.TabIndex = 30
+        Me.Label16.Text = "Punto 14"
+        '
+        'TextBox15
+        '
+        Me.TextBox15.Location = New System.Drawing.Point(327, 94)
+        Me.TextBox15.Name = "TextBox15"
+        Me.TextBox15.Size = New System.Drawing.Size(160, 20)
+        Me.TextBox15.TabIndex = 31
+        '
+        'Label17
+        '
+        Me.Label17.AutoSize = True
+        Me.Label17.Location = New System.Drawing.Point(262, 122)
+        Me.Label17.Name = "Label17"
+        Me.Label17.TabIndex = 32
+        Me.Label17.Text = "Punto 15"
+        '
+        'TextBox16
+        '
+        Me.TextBox16.Location = New System.Drawing.Point(327, 119)
+        Me.TextBox16.Name = "TextBox16"
+        Me.TextBox16.Size = New System.Drawing.Size(160, 20)
+        Me.TextBox16.TabIndex = 33
+        '
+        'Label18
+        '
+        Me.Label18.AutoSize = True
+        Me.Label18.Location = New System.Drawing.Point(262, 147)
+        Me.Label18.Name = "Label18"
+        Me.Label18.TabIndex = 34
+        Me.Label18.Text = "Punto 16"
+        '
+        'TextBox17
+        '
+        Me.TextBox17.Location = New System.Drawing.Point(327, 144)
+        Me.TextBox17.Name = "TextBox17"
+        Me.TextBox17.Size = New System.Drawing.Size(160, 20)
+        Me.TextBox17.TabIndex = 35
+        '
+        'Label19
+        '
+        Me.Label19.AutoSize = True
+        Me.Label19.Location = New System.Drawing.Point(262, 172)
+        Me.Label19.Name = "Label19"
+        Me.Label19.TabIndex = 36
+        Me.Label19.Text = "Punto 17"
+        '
+        'TextBox18
+        '
+        Me.TextBox18.Location = New System.Drawing.Point(327, 169)
+        Me.TextBox18.Name = "TextBox18"
+        Me.TextBox18.Size = New System.Drawing.Size(160, 20)
+        Me.TextBox18.TabIndex = 37
+        '
+        'Label20
+        '
+        Me.Label20.AutoSize = True
+        Me.Label20.Location = New System.Drawing.Point(262, 197)
+        Me.Label20.Name = "Label20"
+        Me.Label20.TabIndex = 38
+        Me.Label20.Text = "Punto 18"
+        '
+        'TextBox19
+        '
+        Me.TextBox19.Location = New System.Drawing.Point(327, 194)
+        Me.TextBox19.Name = "TextBox19"
+        Me.TextBox19.Size = New System.Drawing.Size(160, 20)
+        Me.TextBox19.TabIndex = 39
+        '
+        'Label21
+        '
+        Me.Label21.AutoSize = True
+        Me.Label21.Location = New System.Drawing.Point(262, 222)
+        Me.Label21.Name = "Label21"
+        Me.Label21.TabIndex = 40
+        Me.Label21.Text = "Punto 19"
+        '
+        'TextBox20
+        '
+        Me.TextBox20.Location = New System.Drawing.Point(327, 219)
+        Me.TextBox20.Name = "TextBox20"
+        Me.TextBox20.Size = New System.Drawing.Size(160, 20)
+        Me.TextBox20.TabIndex = 41
+        '
+        'Label22
+        '
+        Me.Label22.AutoSize = True
+        Me.Label22.Location = New System.Drawing.Point(262, 247)
+        Me.Label22.Name = "Label22"
+        Me.Label22.TabIndex = 42
+        Me.Label22.Text = "Punto 20"
+        '
+        'TextBox21
+        '
+        Me.TextBox21.Location = New System.Drawing.Point(327, 244)
+        Me.TextBox21.Name = "TextBox21"
+        Me.TextBox21.Size = New System.Drawing.Size(160, 20)
+        Me.TextBox21.TabIndex = 43
+        '
+        'Label23
+        '
+        Me.Label23.AutoSize = True
+        Me.Label23.Location = New System.Drawing.Point(262, 272)
+        Me.Label23.Name = "Label23"
+        Me.Label23.TabIndex = 44
+        Me.Label23.Text = "Punto 21"
+        '
+        'TextBox22
+        '
+        Me.TextBox22.Location = New System.Drawing.Point(327, 269)
+        Me.TextBox22.Name = "TextBox22"
+        Me.TextBox22.Size = New System.Drawing.Size(160, 20)
+        Me.TextBox22.TabIndex = 45
+        '
+        'Label24
+        '
+        Me.Label24.AutoSize = True
+        Me.Label24.Location = New System.Drawing.Point(12, 322)
+        Me.Label24.Name = "Label24"
+        Me.Label24.TabIndex = 46
+        Me.Label24.Text = "Note"
+        '
+        'TextBox23
+        '
+        Me.TextBox23.Location = New System.Drawing.Point(12, 339)
+        Me.TextBox23.Name = "TextBox23"
+        Me.TextBox23.Size = New System.Drawing.Size(473, 50)
+        Me.TextBox23.TabIndex = 47
+        Me.TextBox23.Multiline = True
+        Me.TextBox23.MaxLength = 200
+        '
+        'Button1
+        '
+        Me.Button1.Location = New System.Drawing.Point(335, 397)
+        Me.Button1.Name = "Button1"
+        Me.Button1.Size = New System.Drawing.Size(150, 32)
+        Me.Button1.TabIndex = 48
+        Me.Button1.Text = "SALVA"
+        Me.Button1.UseVisualStyleBackColor = True
         '
         '_21punti
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.ClientSize = New System.Drawing.Size(300, 120)
+        Me.ClientSize = New System.Drawing.Size(497, 440)
+        Me.Controls.Add(Me.Label1)
+        Me.Controls.Add(Me.TextBox1)
+        Me.Controls.Add(Me.Label2)
+        Me.Controls.Add(Me.DateTimePicker1)
+        Me.Controls.Add(Me.Label3)
+        Me.Controls.Add(Me.TextBox2)
+        Me.Controls.Add(Me.Label4)
+        Me.Controls.Add(Me.TextBox3)
+        Me.Controls.Add(Me.Label5)
+        Me.Controls.Add(Me.TextBox4)
+        Me.Controls.Add(Me.Label6)
+        Me.Controls.Add(Me.TextBox5)
+        Me.Controls.Add(Me.Label7)
+        Me.Controls.Add(Me.TextBox6)
+        Me.Controls.Add(Me.Label8)
+        Me.Controls.Add(Me.TextBox7)
+        Me.Controls.Add(Me.Label9)
+        Me.Controls.Add(Me.TextBox8)
+        Me.Controls.Add(Me.Label10)
+        Me.Controls.Add(Me.TextBox9)
+        Me.Controls.Add(Me.Label11)
+        Me.Controls.Add(Me.TextBox10)
+        Me.Controls.Add(Me.Label12)
+        Me.Controls.Add(Me.TextBox11)
+        Me.Controls.Add(Me.Label13)
+        Me.Controls.Add(Me.TextBox12)
+        Me.Controls.Add(Me.Label14)
+        Me.Controls.Add(Me.TextBox13)
+        Me.Controls.Add(Me.Label15)
+        Me.Controls.Add(Me.TextBox14)
+        Me.Controls.Add(Me.Label16)
+        Me.Controls.Add(Me.TextBox15)
+        Me.Controls.Add(Me.Label17)
+        Me.Controls.Add(Me.TextBox16)
+        Me.Controls.Add(Me.Label18)
+        Me.Controls.Add(Me.TextBox17)
+        Me.Controls.Add(Me.Label19)
+        Me.Controls.Add(Me.TextBox18)
+        Me.Controls.Add(Me.Label20)
+        Me.Controls.Add(Me.TextBox19)
+        Me.Controls.Add(Me.Label21)
+        Me.Controls.Add(Me.TextBox20)
+        Me.Controls.Add(Me.Label22)
+        Me.Controls.Add(Me.TextBox21)
+        Me.Controls.Add(Me.Label23)
+        Me.Controls.Add(Me.TextBox22)
+        Me.Controls.Add(Me.Label24)
+        Me.Controls.Add(Me.TextBox23)
+        Me.Controls.Add(Me.Button1)
+        Me.BackColor = System.Drawing.SystemColors.GradientInactiveCaption
         Me.Name = "_21punti"
-        Me.Text = "21punti"
+        Me.Text = "Esame 21 Punti"
         Me.ResumeLayout(False)
+        Me.PerformLayout()
 
     End Sub
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents TextBox1 As System.Windows.Forms.TextBox
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents DateTimePicker1 As System.Windows.Forms.DateTimePicker
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents TextBox2 As System.Windows.Forms.TextBox
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents TextBox3 As System.Windows.Forms.TextBox
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents TextBox4 As System.Windows.Forms.TextBox
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents TextBox5 As System.Windows.Forms.TextBox
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents TextBox6 As System.Windows.Forms.TextBox
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents TextBox7 As System.Windows.Forms.TextBox
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents TextBox8 As System.Windows.Forms.TextBox
+    Friend WithEvents Label10 As System.Windows.Forms.Label
+    Friend WithEvents TextBox9 As System.Windows.Forms.TextBox
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents TextBox10 As System.Windows.Forms.TextBox
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents TextBox11 As System.Windows.Forms.TextBox
+    Friend WithEvents Label13 As System.Windows.Forms.Label
+    Friend WithEvents TextBox12 As System.Windows.Forms.TextBox
+    Friend WithEvents Label14 As System.Windows.Forms.Label
+    Friend WithEvents TextBox13 As System.Windows.Forms.TextBox
+    Friend WithEvents Label15 As System.Windows.Forms.Label
+    Friend WithEvents TextBox14 As System.Windows.Forms.TextBox
+    Friend WithEvents Label16 As System.Windows.Forms.Label
+    Friend WithEvents TextBox15 As System.Windows.Forms.TextBox
+    Friend WithEvents Label17 As System.Windows.Forms.Label
+    Friend WithEvents TextBox16 As System.Windows.Forms.TextBox
+    Friend WithEvents Label18 As System.Windows.Forms.Label
+    Friend WithEvents TextBox17 As System.Windows.Forms.TextBox
+    Friend WithEvents Label19 As System.Windows.Forms.Label
+    Friend WithEvents TextBox18 As System.Windows.Forms.TextBox
+    Friend WithEvents Label20 As System.Windows.Forms.Label
+    Friend WithEvents TextBox19 As System.Windows.Forms.TextBox
+    Friend WithEvents Label21 As System.Windows.Forms.Label
+    Friend WithEvents TextBox20 As System.Windows.Forms.TextBox
+    Friend WithEvents Label22 As System.Windows.Forms.Label
+    Friend WithEvents TextBox21 As System.Windows.Forms.TextBox
+    Friend WithEvents Label23 As System.Windows.Forms.Label
+    Friend WithEvents TextBox22 As System.Windows.Forms.TextBox
+    Friend WithEvents Label24 As System.Windows.Forms.Label
+    Friend WithEvents TextBox23 As System.Windows.Forms.TextBox
+    Friend WithEvents Button1 As System.Windows.Forms.Button
 End Class
