@@ -239,6 +239,58 @@ Public Class Clienti
         Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
     End Sub
 
+    <Test>
+    Public Sub SituazioneBusteNuovaModificaStampaEdElimina()
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Accedi(messaggi)
+        Dim pdf As String()
+        Try
+            Sqlite("Database.mdb", "INSERT INTO DatiFatture (ID,Nome,Via,N,CAP,Citta,Stato,Piva,CF,Reg,Logo) VALUES (0,'Ottica Sole','Via Roma','1','50100','Firenze','Italia','01234567890','','','')")
+            Sqlite("Database.mdb", "INSERT INTO Anagrafica (RagioneSociale,Cognome,Nome,DataNascita) VALUES ('','Rossi','Maria','1970-05-01 00:00:00'),('','Bianchi','Luca','1980-01-01 00:00:00')")
+            ' A new envelope, from the card of the client (BUSTA LAVORO): prices above the deposit, compiled today.
+            Dim scheda As Form = ApriScheda(principale)
+            Dim griglia As DataGridView = Casella(Modulo("AnagraficaClienti"), "DataGridView1")
+            Premi(scheda, "Button37")
+            Dim buste As Form = Modulo("Stampabusta")
+            Attendi(Function() buste.Visible)
+            Assert.AreEqual("Bianchi Luca", CType(Casella(buste, "ComboBox1"), ComboBox).Text)
+            Scrivi(buste, "TextBox6", "120,00", "TextBox7", "80,00", "TextBox11", "50,00")
+            CType(Casella(buste, "CheckBox7"), CheckBox).Checked = True
+            Premi(buste, "Button4")
+            buste.Close()
+            scheda.Close()
+            Dim IDCliente As String = Sqlite("Database.mdb", "SELECT ID FROM Anagrafica WHERE Cognome='Bianchi'")
+            Assert.AreEqual(IDCliente & "|120.0|80.0|50.0|Si", Sqlite("Database.mdb", "SELECT CampoA1,CampoD1,CampoD2,CampoV1,CampoA7 FROM Table08 WHERE CODICE='buste'"))
+            Assert.AreEqual("Acconto|" & IDCliente, Sqlite("Database.mdb", "SELECT Campo2,Cliente FROM Scadenzario WHERE Buste=(SELECT ID FROM Table08)"))
+            ' Anagrafiche > Situazione Buste: the envelopes of the client chosen; the one chosen in the list,
+            ' its deposit raised to the total, modified and its reminder done; printed; deleted.
+            Programma.Premi(principale, "SituazioneBusteToolStripMenuItem")
+            buste = Modulo("Stampabusta")
+            Attendi(Function() buste.Visible)
+            Dim clienti As ComboBox = Casella(buste, "ComboBox1")
+            Assert.AreEqual({"Bianchi Luca", "Rossi Maria"}, clienti.Items.Cast(Of String).ToArray())
+            griglia = Casella(buste, "DataGridView1")
+            clienti.SelectedIndex = 1
+            Assert.AreEqual(0, griglia.RowCount)
+            clienti.SelectedIndex = 0
+            Assert.AreEqual(1, griglia.RowCount)
+            Assert.AreEqual("Bianchi Luca", griglia.Item(5, 0).Value)
+            Clicca(buste, griglia, 0)
+            Assert.AreEqual("120", Casella(buste, "TextBox6").Text)
+            Scrivi(buste, "TextBox11", "200,00")
+            Premi(buste, "Button3")
+            Assert.AreEqual("200.0|S", Sqlite("Database.mdb", "SELECT CampoV1,Fatto FROM Table08,Scadenzario WHERE Buste=Table08.ID"))
+            pdf = StampaInPDF(Sub() Premi(buste, "Button1"))
+            Clicca(buste, griglia, 0)
+            RispondiSi("Eliminare definitivamente la busta", Sub() Premi(buste, "Button5"))
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual("0", Sqlite("Database.mdb", "SELECT count(*) FROM Table08"))
+        Assert.AreEqual("Busta Salvata.|Busta Modificata.", String.Join("|", messaggi.Where(Function(m) m.StartsWith("Busta"))))
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+    End Sub
+
     ' The card of the first client of the register, opened as the user opens it: Anagrafiche >
     ' Anagrafica Clienti, VISUALIZZA LA SCHEDA.
     Private Shared Function ApriScheda(ByVal principale As Form) As Form
@@ -291,6 +343,34 @@ Public Class Clienti
         Finally
             timer.Stop()
         End Try
+    End Sub
+
+    ' azione run with the Yes/No message box whose text begins with testo answered Yes, as a user
+    ' answers it: the shared answerer (Programma) takes only a text that ends in "?" for a
+    ' question, so it waits meanwhile.
+    Private Shared Sub RispondiSi(ByVal testo As String, ByVal azione As Action)
+        Dim condiviso As Timer = GetType(Programma).GetField("Risponditore", Reflection.BindingFlags.Static Or Reflection.BindingFlags.NonPublic).GetValue(Nothing)
+        Dim timer As New Timer With {.Interval = 100}
+        AddHandler timer.Tick, Sub()
+                                   For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                                       Dim campo As Reflection.FieldInfo = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+                                       If f.Visible AndAlso campo IsNot Nothing Then f.DialogResult = If(CStr(campo.GetValue(f)).StartsWith(testo), DialogResult.Yes, DialogResult.OK)
+                                   Next
+                               End Sub
+        condiviso.Stop()
+        timer.Start()
+        Try
+            azione()
+        Finally
+            timer.Stop()
+            condiviso.Start()
+        End Try
+    End Sub
+
+    ' A row of the form's DataGridView1 clicked with the left button (its MouseClick handler).
+    Private Shared Sub Clicca(ByVal form As Form, ByVal griglia As DataGridView, ByVal riga As Integer)
+        griglia.CurrentCell = griglia.Item(1, riga)
+        form.GetType().GetMethod("DataGridView1_MouseClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(form, New Object() {griglia, New MouseEventArgs(MouseButtons.Left, 1, 10, 10, 0)})
     End Sub
 
     ' Boxes of the form filled as a user types them: name, text, name, text...

@@ -51,6 +51,7 @@ Partial Public Class Stampabusta
             SQL = "SELECT ID,RagioneSociale,Cognome,Nome FROM Anagrafica ORDER BY RagioneSociale, Cognome, Nome"
             ComandoCliente = New OleDbCommand(SQL, objConnection)
             dR = ComandoCliente.ExecuteReader
+            ReDim CLIENTE(X)
             For I = 0 To X - 1
                 dR.Read()
                 ' A company shows as its name with the person in brackets; a private customer

@@ -518,6 +518,69 @@ Partial Public Class Stampabusta
 
     End Sub
 
+    ''' <summary>
+    ''' Writes the envelope chosen in the list back to Table08, as salva writes a new one, and brings
+    ''' its deposit reminder in the Scadenzario (Buste = the envelope's ID) up to date: reopened or
+    ''' added while the total is above the deposit, marked done otherwise (as zStampabusta does).
+    ''' </summary>
     Private Sub modifica()
+        Dim ID As Integer = DataGridView1.Item(0, DataGridView1.CurrentRow.Index).Value
+        Dim spunte() As String = {If(CheckBox1.Checked, "Si", "No"), If(CheckBox2.Checked, "Si", "No"), If(CheckBox4.Checked, "Si", "No"), If(CheckBox5.Checked, "Si", "No"), If(CheckBox6.Checked, "Si", "No"), If(CheckBox3.Checked, "Si", "No")}
+        Dim spunte1() As String = {If(CheckBox7.Checked, "Si", "No"), If(CheckBox8.Checked, "Si", "No"), If(CheckBox9.Checked, "Si", "No"), If(CheckBox10.Checked, "Si", "No")}
+        Dim armatura As String = If(RadioButton1.Checked, "1", If(RadioButton2.Checked, "2", "3"))
+        Dim dates() As String = {DateTimePicker1.Value.Day & "/" & DateTimePicker1.Value.Month & "/" & DateTimePicker1.Value.Year, DateTimePicker2.Value.Day & "/" & DateTimePicker2.Value.Month & "/" & DateTimePicker2.Value.Year,
+                                 DateTimePicker3.Value.Day & "/" & DateTimePicker3.Value.Month & "/" & DateTimePicker3.Value.Year, DateTimePicker4.Value.Day & "/" & DateTimePicker4.Value.Month & "/" & DateTimePicker4.Value.Year}
+        If objConnection.State = ConnectionState.Closed Then objConnection.Open()
+        Dim Cmd As New OleDbCommand("UPDATE Table08 SET CampoA1=?,CampoA2=?,CampoA3=?,CampoA4=?,CampoA5=?,CampoA11=?,CampoA12=?,CampoA13=?,CampoA14=?,CampoA15=?,CampoA16=?,CampoA6=?,CampoA17=?,CampoA18=?," &
+                                    "CampoD1=?,CampoD2=?,CampoD3=?,CampoD4=?,CampoD5=?,CampoV1=?,CampoA7=?,CampoA8=?,CampoA9=?,CampoA10=?,Data01=?,Data02=?,Data03=?,Data04=? WHERE CODICE='buste' AND ID=?", objConnection)
+        For Each valore As String In New String() {TextBox1.Text, TextBox2.Text, TextBox4.Text, TextBox5.Text, TextBox12.Text,
+                                                   spunte(0), spunte(1), spunte(2), spunte(3), spunte(4), spunte(5), armatura, TextBox3.Text, TextBox13.Text,
+                                                   TextBox6.Text, TextBox7.Text, TextBox8.Text, TextBox9.Text, TextBox10.Text, TextBox11.Text,
+                                                   spunte1(0), spunte1(1), spunte1(2), spunte1(3), dates(0), dates(1), dates(2), dates(3)}
+            Cmd.Parameters.AddWithValue("?", valore)
+        Next
+        Cmd.Parameters.AddWithValue("?", ID)
+        Cmd.ExecuteNonQuery()
+        Dim totale As Double
+        Try
+            totale = TextBox6.Text * 1 + TextBox7.Text * 1 + TextBox8.Text * 1 + TextBox9.Text * 1 + TextBox10.Text * 1
+        Catch ex As Exception
+            totale = 0
+        End Try
+        Dim Conta As New OleDbCommand("SELECT count(*) FROM Scadenzario WHERE Buste=?", objConnection)
+        Conta.Parameters.AddWithValue("?", ID)
+        Dim esiste As Integer = Conta.ExecuteScalar()
+        If totale > TextBox11.Text * 1 Then
+            ' The reminder's date is the last of the ticked processing dates.
+            Dim scadenza As Date
+            If CheckBox7.Checked Then scadenza = DateTimePicker1.Value.Date
+            If CheckBox8.Checked Then scadenza = DateTimePicker2.Value.Date
+            If CheckBox9.Checked Then scadenza = DateTimePicker3.Value.Date
+            If CheckBox10.Checked Then scadenza = DateTimePicker4.Value.Date
+            Dim utente As String = New OleDbCommand("SELECT Nome FROM Utente2 WHERE 1", objConnection).ExecuteScalar()
+            If esiste > 0 Then
+                Cmd = New OleDbCommand("UPDATE Scadenzario SET Fatto='N',Data=?,Campo1=?,Campo2='Acconto',Nota1=?,Nota2='',Nota3='',Nota4='',Datainserimento=?,Campo4=? WHERE Buste=?", objConnection)
+            Else
+                Cmd = New OleDbCommand("INSERT INTO Scadenzario (Data,Campo1,Nota1,Datainserimento,Campo4,Buste,Orario,Campo2,Campo3,Nota2,Nota3,Nota4,Campo5,Campo6,Cliente) VALUES (?,?,?,?,?,?,9,'Acconto','','','','','Riscossione','',?)", objConnection)
+            End If
+            For Each valore As Object In New Object() {scadenza, utente, "Busta in lavorazione (Acconto:€" & TextBox11.Text & ")", DateTimePicker1.Value.Date, ComboBox1.Text, ID}
+                Cmd.Parameters.AddWithValue("?", valore)
+            Next
+            If esiste = 0 Then Cmd.Parameters.AddWithValue("?", TextBox1.Text)
+            Cmd.ExecuteNonQuery()
+        ElseIf esiste > 0 Then
+            Cmd = New OleDbCommand("UPDATE Scadenzario SET Fatto='S',Datafatto=? WHERE Buste=?", objConnection)
+            Cmd.Parameters.AddWithValue("?", Date.Today)
+            Cmd.Parameters.AddWithValue("?", ID)
+            Cmd.ExecuteNonQuery()
+        End If
+        MsgBox("Busta Modificata.", MsgBoxStyle.Information)
+        Cmd = New OleDbCommand("INSERT INTO Operazioni (Data,Ora,Testo,Utente) VALUES (?,?,?,?)", objConnection)
+        Cmd.Parameters.AddWithValue("?", CStr(Now.Date))
+        Cmd.Parameters.AddWithValue("?", Now.Hour & ":" & Now.Minute)
+        Cmd.Parameters.AddWithValue("?", "Modificata Busta N°" & TextBox3.Text & " del " & DateTimePicker1.Value.ToString.Substring(0, 10))
+        Cmd.Parameters.AddWithValue("?", Principale.TextBox6.Text)
+        Cmd.ExecuteNonQuery()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
     End Sub
 End Class

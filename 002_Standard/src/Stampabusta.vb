@@ -119,7 +119,7 @@ Partial Public Class Stampabusta
         If (ComboBox1.SelectedIndex <> -1) Then
             ' CLIENTE is read at the combo's selected index, so its entries must stay in the same
             ' order as the combo items.
-            valoreCliente = CLIENTE(ComboBox1.SelectedIndex).ToString
+            valoreCliente = Me.CLIENTE(ComboBox1.SelectedIndex).ToString
             ' OLE DB binds "?" by position. The parameter is added only when this text is
             ' non-empty, so both must change together.
             strCliente = " AND CampoA1=?"

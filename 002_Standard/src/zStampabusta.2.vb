@@ -33,6 +33,7 @@ Partial Public Class zStampabusta
             Ordinamento = "SELECT ID,RagioneSociale,Cognome,Nome FROM Anagrafica ORDER BY RagioneSociale, Cognome, Nome"
             Dim sqlcmd As MySqlCommand = New MySqlCommand(Ordinamento, objConnection)
             Dim sqlDtr As MySqlDataReader = sqlcmd.ExecuteReader()
+            ReDim CLIENTE(Totcli)
             For x As Integer = 0 To Totcli - 1
                 sqlDtr.Read()
                 ' Item text is "RagioneSociale (Cognome Nome)" when the company name is not blank,
