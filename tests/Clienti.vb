@@ -291,6 +291,34 @@ Public Class Clienti
         Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
     End Sub
 
+    <Test>
+    Public Sub RubricaTelefonicaCercaEApreLaSchedaDelTrovato()
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Accedi(messaggi)
+        Try
+            Sqlite("Database.mdb", "INSERT INTO Anagrafica (RagioneSociale,Cognome,Nome,DataNascita,Tel1) VALUES ('','Rossi','Maria','1970-05-01 00:00:00','055123'),('','Bianchi','Luca','1980-01-01 00:00:00','06123')")
+            Programma.Premi(principale, "RubricaTelefonicaToolStripMenuItem")
+            Dim rubrica As Form = Modulo("RubricaTelefonica")
+            Attendi(Function() rubrica.Visible)
+            CType(Casella(rubrica, "CheckBox1"), CheckBox).Checked = True ' CLIENTI
+            CType(Casella(rubrica, "RadioButton2"), RadioButton).Checked = True ' Cognome
+            Scrivi(rubrica, "TextBox1", "Bian")
+            Premi(rubrica, "Button1")
+            Dim griglia As DataGridView = Casella(rubrica, "DataGridView4")
+            Assert.AreEqual("CLIENTE Bianchi Luca 06123", String.Join(" ", {1, 3, 4, 5}.Select(Function(c) griglia.Item(c, 0).Value)))
+            Assert.AreEqual(1, griglia.RowCount)
+            ' A double click on the row found opens its client's card.
+            griglia.CurrentCell = griglia.Item(2, 0)
+            rubrica.GetType().GetMethod("DataGridView4_CellDoubleClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(rubrica, New Object() {griglia, New DataGridViewCellEventArgs(2, 0)})
+            Dim scheda As Form = Modulo("SchedaCliente")
+            Attendi(Function() scheda.Visible)
+            Assert.AreEqual("Bianchi Luca", Casella(scheda, "TextBox1").Text & " " & Casella(scheda, "TextBox2").Text)
+        Finally
+            Esci(principale)
+        End Try
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+    End Sub
+
     ' The card of the first client of the register, opened as the user opens it: Anagrafiche >
     ' Anagrafica Clienti, VISUALIZZA LA SCHEDA.
     Private Shared Function ApriScheda(ByVal principale As Form) As Form

@@ -392,11 +392,15 @@ Gestione: If Err.Number <> 0 Then
         If e.RowIndex = -1 Then
             Exit Sub
         End If
+        aprischeda()
     End Sub
     Private Sub aprischeda()
         On Error GoTo Gestione
         Dim valore As String = DataGridView4.Item(1, DataGridView4.CurrentRow.Index).Value
         If valore = "CLIENTE" Then
+            ' The card takes its client from the phone book's current row.
+            Principale.TextSchedaCli.Text = "6"
+            SchedaCliente.Close()
             SchedaCliente.MdiParent = Principale
             SchedaCliente.Show()
         End If

@@ -104,6 +104,8 @@ Partial Public Class SchedaCliente
                 ID = ScadenzarioM.TextBox10.Text
             Case "5"
                 ID = ScadenzarioG.TextBox10.Text
+            Case "6"
+                ID = RubricaTelefonica.DataGridView4.Item(0, RubricaTelefonica.DataGridView4.CurrentRow.Index).Value
 
         End Select
         Dim r, c As Integer
