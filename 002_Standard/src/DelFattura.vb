@@ -368,6 +368,7 @@ Err_cmdok_Click:
             dsqlUT = New OleDbCommand(sSQL, objConnection)
 
             rsUT = dsqlUT.ExecuteReader
+            ReDim CLIENTE(i)
             For j = 0 To i - 1
                 rsUT.Read()
                 ' Companies are shown as "RagioneSociale (Cognome Nome)". Customers without

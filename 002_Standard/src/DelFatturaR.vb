@@ -335,6 +335,7 @@ riempiseCODICIGiroVoce:
             Reader = CommandAname.ExecuteReader
             ' The loop reads exactly as many rows as the count query returned, so the count and
             ' the list must come from the same table.
+            ReDim CLIENTE(Numero)
             For i = 0 To Numero - 1 Step +1
                 Reader.Read()
                 ' A supplier with a company name shows as "RagioneSociale (Cognome Nome)". Without

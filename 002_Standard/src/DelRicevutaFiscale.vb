@@ -291,6 +291,7 @@ Routine_Error:
             objCmd1 = New OleDbCommand(strsql, objConnection)
             Dim objReader1 As OleDbDataReader
             objReader1 = objCmd1.ExecuteReader()
+            ReDim CLIENTE(numero)
             For i = 0 To numero - 1
                 objReader1.Read()
                 ' Shows "Company (Surname Name)" when the company field is filled, otherwise

@@ -193,6 +193,7 @@ err_Renamed:
             ' If the loop fails, the reader is still closed and the list keeps the rows added so
             ' far.
             Try
+                ReDim CLIENTE(daleggere)
                 For i = 0 To daleggere - 1
                     reader1.Read()
                     ' A customer with a company name is listed as "company (surname name)",

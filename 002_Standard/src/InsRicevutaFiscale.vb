@@ -282,6 +282,7 @@ L0:
             Dim CMD1 As New OleDbCommand(sqltxt, objConnection)
             Dim objReader1 As OleDbDataReader
             objReader1 = CMD1.ExecuteReader()
+            ReDim CLIENTE(lungh)
             For ii As Integer = 0 To lungh - 1
                 objReader1.Read()
                 ' A non-empty company name is shown with the person's name in brackets. Otherwise

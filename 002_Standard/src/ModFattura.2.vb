@@ -137,6 +137,7 @@ errore:
             Dim x0 As Integer
             ' The loop reads exactly count(*) rows. If rows vanish between the two queries,
             ' reading a missing row raises an error and the handler below takes over.
+            ReDim CLIENTE(maxci)
             For x0 = 0 To maxci - 1
                 oldreader.Read()
                 ' With both company and surname present, the item shows "Company (Surname Name)".

@@ -64,6 +64,7 @@ Partial Public Class ModFatturaR
             lettorex = Comandox.ExecuteReader
             ' Reads exactly the number of rows counted above, so the count and this query must
             ' cover the same rows.
+            ReDim CLIENTE(X)
             For Z = 0 To X - 1
                 lettorex.Read()
                 ' Shows the company name with the surname and name in brackets, or the surname and

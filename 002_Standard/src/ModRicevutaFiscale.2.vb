@@ -72,6 +72,7 @@ Partial Public Class ModRicevutaFiscale
 
             ' Reads exactly the number of rows the count query returned. Both queries read the
             ' whole Anagrafica table.
+            ReDim CLIENTE(cnt)
             For i = 0 To cnt - 1
                 objDataReader2.Read()
 

@@ -65,6 +65,7 @@ Partial Public Class VisualFattura
             dr = CMD.ExecuteReader()
             ' The loop reads as many rows as the earlier count returned, without checking Read's
             ' result.
+            ReDim CLIENTE(NumResAnac)
             For y = 0 To NumResAnac - 1
                 dr.Read()
                 If dr.Item(1).ToString <> "" And dr.Item(2).ToString <> "" Then

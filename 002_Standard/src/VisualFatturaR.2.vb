@@ -56,6 +56,7 @@ Partial Public Class VisualFatturaR
             Dim dr1 As OleDbDataReader = cmd1.ExecuteReader()
             ' Reads exactly the number of rows from the count query. CLIENTE(i) keeps the ID of
             ' the combo item at the same index, so CLIENTE must hold at least num entries.
+            ReDim CLIENTE(num)
             For i = 0 To CInt(num - 1)
                 dr1.Read()
                 ' RagioneSociale and Cognome both set gives "RagioneSociale (Cognome Nome)". With

@@ -354,6 +354,7 @@ Gestione:
             Dim objCommand As New MySqlCommand(sql, objConnection)
             Dim objReader As MySqlDataReader
             objReader = objCommand.ExecuteReader
+            ReDim CLIENTE(Q)
             For x As Integer = 0 To Q - 1
                 objReader.Read()
                 ' A customer with a RagioneSociale is shown as "RagioneSociale (Cognome Nome)";

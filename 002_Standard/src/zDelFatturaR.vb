@@ -328,6 +328,7 @@ errore:
             Dim k As Integer
             ' The loop reads as many rows as the earlier count returned. If rows are added or
             ' removed between the two queries, the list and the ID array stop matching the table.
+            ReDim CLIENTE(Am)
             For k = 0 To Am - 1
                 Datareaderd.Read()
                 RagSoc = Datareaderd.Item(1).ToString

@@ -8,7 +8,7 @@ Imports Microsoft.Office.Interop
 Partial Public Class zDelRicevutaFiscale
     Inherits System.Windows.Forms.Form
 
-    Dim objConnectionbis As MySqlConnection
+    Dim objConnectionbis As New MySqlConnection("Data Source=" & Principale.TextBoxiIndirizzo.Text & ";Database=" & Principale.TextBoxiDatabase.Text & ";User=" & Principale.TextBoxiUser.Text & ";Password=" & Principale.TextBoxiPassword.Text & ";Connect Timeout=30;")
     Dim NumeroRighe As Integer
     Dim STARTC As Integer
     Dim ENDC As Integer

@@ -315,6 +315,7 @@ Err_Manager:
             objReader1 = objCommand_dare.ExecuteReader()
             ' Exactly n rows are read, n being the count from the earlier query, so the rows must
             ' not change between the two queries.
+            ReDim CLIENTE(n)
             For i As Integer = 0 To n - 1
                 objReader1.Read()
                 ' A customer with a company name is shown as "RagioneSociale (Cognome Nome)". One

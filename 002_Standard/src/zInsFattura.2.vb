@@ -80,6 +80,7 @@ Partial Public Class zInsFattura
             objCommand = New MySqlCommand(sqlstring, objConnection)
             objReader = objCommand.ExecuteReader()
             ' Reads exactly as many rows as the first count query returned.
+            ReDim CLIENTE(recordsCount)
             For idx = 0 To recordsCount - 1
                 objReader.Read()
                 ' With a company name the entry reads "Company (Surname Name)", otherwise "Surname

@@ -321,6 +321,7 @@ L0:
             Dim com2 As New MySqlCommand(strQuery, objConnection)
             Dim dati2 As MySqlDataReader = com2.ExecuteReader
             Dim INDICE3 As Integer
+            ReDim CLIENTE(NRECORD)
             For INDICE3 = 0 To NRECORD - 1
                 dati2.Read()
                 ' Company name first, with surname and name in brackets. Without a company name,

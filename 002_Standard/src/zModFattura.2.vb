@@ -27,7 +27,7 @@ Partial Public Class zModFattura
     Friend WithEvents DataGridView1 As System.Windows.Forms.DataGridView
 
     Dim objConnection As New MySqlConnection("Data Source=" & Principale.TextBoxiIndirizzo.Text & ";Database=" & Principale.TextBoxiDatabase.Text & ";User=" & Principale.TextBoxiUser.Text & ";Password=" & Principale.TextBoxiPassword.Text & ";Connect Timeout=30;")
-    Dim objConnectionbis As MySqlConnection
+    Dim objConnectionbis As New MySqlConnection("Data Source=" & Principale.TextBoxiIndirizzo.Text & ";Database=" & Principale.TextBoxiDatabase.Text & ";User=" & Principale.TextBoxiUser.Text & ";Password=" & Principale.TextBoxiPassword.Text & ";Connect Timeout=30;")
     Dim CLIENTE() As Integer
     Dim NumeroRighe As Integer
     Dim STARTC As Integer
@@ -75,6 +75,7 @@ Partial Public Class zModFattura
             dataReader = cmd.ExecuteReader()
             ' The loop reads exactly the X rows counted above. CLIENTE must already hold at least
             ' X slots, because item i of ComboBox8 is paired with CLIENTE(i).
+            ReDim CLIENTE(X)
             For i = 0 To X - 1
                 dataReader.Read()
                 ' If both company and surname are set, the entry reads "Company (Surname Name)".

@@ -5,7 +5,7 @@ Partial Public Class zModFatturaR
     Inherits System.Windows.Forms.Form
 
     Dim objConnection As New MySqlConnection("Data Source=" & Principale.TextBoxiIndirizzo.Text & ";Database=" & Principale.TextBoxiDatabase.Text & ";User=" & Principale.TextBoxiUser.Text & ";Password=" & Principale.TextBoxiPassword.Text & ";Connect Timeout=30;")
-    Dim objConnectionbis As MySqlConnection
+    Dim objConnectionbis As New MySqlConnection("Data Source=" & Principale.TextBoxiIndirizzo.Text & ";Database=" & Principale.TextBoxiDatabase.Text & ";User=" & Principale.TextBoxiUser.Text & ";Password=" & Principale.TextBoxiPassword.Text & ";Connect Timeout=30;")
     ''' <summary>
     ''' Entry i holds the supplier ID shown at position i of ComboBox8, so both must be filled in
     ''' the same order.
@@ -54,6 +54,7 @@ Partial Public Class zModFatturaR
             Dim objComm1 As New MySqlCommand(query, objConnection)
             Dim reader As MySqlDataReader = objComm1.ExecuteReader
             ' Reads exactly the number of rows counted by the previous query.
+            ReDim CLIENTE(c)
             For i = 0 To c - 1 Step 1
                 reader.Read()
                 If reader(1).ToString <> "" And reader(2).ToString <> "" Then

@@ -3,7 +3,7 @@ Imports MySql.Data.MySqlClient
 Partial Public Class zModRicevutaFiscale
     Inherits System.Windows.Forms.Form
 
-    Private objConnectionbis As MySqlConnection
+    Private objConnectionbis As New MySqlConnection("Data Source=" & Principale.TextBoxiIndirizzo.Text & ";Database=" & Principale.TextBoxiDatabase.Text & ";User=" & Principale.TextBoxiUser.Text & ";Password=" & Principale.TextBoxiPassword.Text & ";Connect Timeout=30;")
 
     Private CLIENTE() As Int32
     Private NumeroRighe As Int32

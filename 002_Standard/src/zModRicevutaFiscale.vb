@@ -261,6 +261,7 @@ L0:     If Err.Number <> 0 Then
             query = "SELECT ID,RagioneSociale,Cognome,Nome FROM Anagrafica ORDER BY RagioneSociale, Cognome, Nome"
             Dim objSqlCommand2 As New MySqlCommand(query, objConnection)
             Dim ObjSqlDataReader2 As MySqlDataReader = objSqlCommand2.ExecuteReader()
+            ReDim CLIENTE(ncontoclienti)
             For c As Integer = 0 To ncontoclienti - 1
                 ObjSqlDataReader2.Read()
                 ' Label format: with both RagioneSociale R and Cognome C, the label is "R (C N)".

@@ -75,6 +75,7 @@ Partial Public Class zVisualFattura
             dr = cmd.ExecuteReader
             ' The loop reads exactly TotRighe rows from the counted query, so CLIENTE must already
             ' hold at least TotRighe elements before this runs.
+            ReDim CLIENTE(TotRighe)
             For i = 0 To TotRighe - 1
                 dr.Read()
                 ' With both a company name and a surname the item reads "Company (Surname Name)";

@@ -2,7 +2,7 @@ Imports MySql.Data.MySqlClient
 Partial Public Class zVisualFattura
     Inherits System.Windows.Forms.Form
 
-    Dim objConnectionbis As MySql.Data.MySqlClient.MySqlConnection
+    Dim objConnectionbis As New MySql.Data.MySqlClient.MySqlConnection("Data Source=" & Principale.TextBoxiIndirizzo.Text & ";Database=" & Principale.TextBoxiDatabase.Text & ";User=" & Principale.TextBoxiUser.Text & ";Password=" & Principale.TextBoxiPassword.Text & ";Connect Timeout=30;")
 
     Friend WithEvents ComboBox10 As System.Windows.Forms.ComboBox
     Friend WithEvents DataGridView4 As System.Windows.Forms.DataGridView

@@ -51,6 +51,7 @@ Partial Public Class zVisualFatturaR
             reader2 = risultati2.ExecuteReader
             ' Reads exactly NUM rows from the earlier count, so CLIENTE must have room for NUM
             ' entries. CLIENTE(i) holds the supplier ID shown at combo position i.
+            ReDim CLIENTE(NUM)
             For riga = 0 To NUM - 1 'numero delle inserzioni
                 reader2.Read()
                 ' Company with the contact in brackets, else surname and name, else the company

@@ -13,7 +13,7 @@ Partial Public Class zVisualRicevutaFiscale
     ''' objConnectionbis only carries the outer receipts reader in riempiGRIGLIAfatture; every other
     ''' query uses objConnection.
     ''' </summary>
-    Dim objConnectionbis As MySqlConnection
+    Dim objConnectionbis As New MySqlConnection("Data Source=" & Principale.TextBoxiIndirizzo.Text & ";Database=" & Principale.TextBoxiDatabase.Text & ";User=" & Principale.TextBoxiUser.Text & ";Password=" & Principale.TextBoxiPassword.Text & ";Connect Timeout=30;")
 
     Friend WithEvents ComboBox10 As System.Windows.Forms.ComboBox
     Friend WithEvents DataGridView4 As System.Windows.Forms.DataGridView

@@ -271,6 +271,7 @@ errtext:
             Dim objSelectCommand1 As New MySqlCommand(SQLSELECT, objConnection)
             Dim objReader11 = objSelectCommand1.ExecuteReader()
             Dim i As Integer
+            ReDim CLIENTE(count1)
             For i = 0 To count1 - 1
                 objReader11.Read()
                 ' Display rule: company with surname gives "Company (Surname Name)"; surname only
