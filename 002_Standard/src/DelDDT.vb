@@ -299,6 +299,7 @@ End If
 
             ' The loop runs as many times as the earlier count said. The count and this query must
             ' see the same rows.
+            ReDim CLIENTE(NRecClienti - 1)
             For i = 0 To NRecClienti - 1
                 objDataReader1.Read()
                 ' Company and surname both present gives "Company (Surname Name)". Surname alone

@@ -267,6 +267,7 @@ salta:
             Dim objCommand As New OleDbCommand(Query, objConnection)
             Dim objReader As OleDbDataReader
             objReader = objCommand.ExecuteReader()
+            ReDim CLIENTE(num - 1)
             For i As Integer = 0 To num - 1
                 objReader.Read()
                 ' A company name is shown with the contact's surname and first name in brackets;

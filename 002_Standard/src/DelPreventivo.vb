@@ -311,6 +311,7 @@ CheckError:
             Dim i As Integer
             ' This loop reads exactly the counted number of rows, so the count and the row query
             ' must cover the same rows.
+            ReDim CLIENTE(numcli - 1)
             For i = 0 To numcli - 1
                 sqlReader1.Read()
 

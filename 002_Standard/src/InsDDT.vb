@@ -286,6 +286,7 @@ Kill:
 
             'ora le lee tutte con un for-next 
 
+            ReDim CLIENTE(countercolonne - 1)
             For i As Integer = 0 To countercolonne - 1
                 drOledb.Read()
                 ' A Null RagioneSociale gives "" through ToString, so those suppliers are shown by

@@ -30,6 +30,7 @@ Partial Public Class InsOrdinazione
             Dim DR1 As OleDbDataReader = Cmd1.ExecuteReader
 
             ' This reads exactly NumElementi rows, the number returned by the count query.
+            ReDim CLIENTE(NumElementi - 1)
             For i As Integer = 0 To NumElementi - 1
                 DR1.Read()
                 If DR1.Item(1).ToString() <> "" Then

@@ -357,6 +357,7 @@ Err_foForm:
                 Dim dbread As OleDb.OleDbDataReader = com.ExecuteReader
                 ' Rows are read as many times as the earlier count, so Anagrafica must hold the
                 ' same rows for both queries.
+                ReDim CLIENTE(rsNumeroClienti - 1)
                 For i = 0 To rsNumeroClienti - 1
                     dbread.Read()
                     ' Customers with a company name show as "Company (Surname Name)". Without one

@@ -265,6 +265,7 @@ errore:
             sql = "SELECT ID,RagioneSociale,Cognome,Nome FROM Fornitori ORDER BY RagioneSociale, Cognome, Nome"
             comando = New OleDbCommand(sql, objConnection)
             riga = comando.ExecuteReader
+            ReDim CLIENTE(numero - 1)
             For i = 0 To numero - 1
                 riga.Read()
                 ' Label rules: company and surname present gives "company (surname name)". No

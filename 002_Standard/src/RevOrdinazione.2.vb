@@ -51,6 +51,7 @@ Partial Public Class RevOrdinazione
             dr = Cmd.ExecuteReader
             ' The row count read above sets how many rows are read here, so both queries must
             ' cover the same set of suppliers.
+            ReDim CLIENTE(N - 1)
             For conta = 0 To N - 1
                 dr.Read()
                 ' A company with a surname shows both, no company shows surname and name, and

@@ -50,6 +50,7 @@ Partial Public Class VisualDDT
             Dim objRead1 = objCmd1.ExecuteReader
 
             ' The loop reads exactly the number of rows counted just before.
+            ReDim CLIENTE(primo - 1)
             For x = 0 To primo - 1
                 objRead1.Read()
 

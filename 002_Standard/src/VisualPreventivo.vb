@@ -294,6 +294,7 @@ err_sub:
             Dim myReader As OleDbDataReader = objCommand.ExecuteReader()
             ' The loop runs exactly as many times as the count returned by the first query. The
             ' list order follows the ORDER BY on company name, surname and name.
+            ReDim CLIENTE(codAna - 1)
             For a = 0 To codAna - 1
                 myReader.Read()
                 ' Each row gets exactly one display text. With a company name and a surname it is

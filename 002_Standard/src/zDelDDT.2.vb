@@ -3,7 +3,7 @@ Imports MySql.Data.MySqlClient
 Partial Public Class zDelDDT
     Inherits System.Windows.Forms.Form
 
-    Dim objConnectionbis As MySqlConnection
+    Dim objConnectionbis As New MySqlConnection("Data Source=" & Principale.TextBoxiIndirizzo.Text & ";Database=" & Principale.TextBoxiDatabase.Text & ";User=" & Principale.TextBoxiUser.Text & ";Password=" & Principale.TextBoxiPassword.Text & ";Connect Timeout=30;")
     Dim NumeroRighe, NumPagine As Integer
     Dim NumPagParziale As Integer = 1
     Dim STARTC As Integer

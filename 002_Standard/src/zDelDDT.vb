@@ -245,6 +245,7 @@ ErrorHandler:
 
             ' The loop runs as many times as the earlier count query returned and does not check
             ' the result of Read(). The two queries are expected to see the same rows.
+            ReDim CLIENTE(QtaArticoli - 1)
             For a = 0 To QtaArticoli - 1
                 objReader2.Read()
                 ' With both a company name and a surname the item reads "Rag (Cognome Nome)". With

@@ -293,6 +293,7 @@ Err_Handler:
             objCommand1.ExecuteReader()
 
             ' Reads exactly numrig rows, the count taken just before.
+            ReDim CLIENTE(numrig - 1)
             For I = 0 To numrig - 1
                 objDataReader1.Read()
                 ComboBox5.Items.Add(objDataReader1(0))

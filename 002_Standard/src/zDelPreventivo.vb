@@ -267,6 +267,7 @@ Partial Public Class zDelPreventivo
 
             ' The loop reads exactly the number of rows counted just before. If rows are added or
             ' removed between the two queries, the list and the count no longer agree.
+            ReDim CLIENTE(numerocliente - 1)
             For i = 0 To numerocliente - 1
                 rd1.Read()
                 ' A customer with a company name is listed as "RagioneSociale (Cognome Nome)". One

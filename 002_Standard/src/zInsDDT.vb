@@ -246,6 +246,7 @@ ErrorHandler:
             strSQL = "SELECT ID,RagioneSociale,Cognome,Nome FROM Fornitori ORDER BY RagioneSociale, Cognome, Nome"
             Dim selQuery2 As New MySqlCommand(strSQL, objConnection)
             Dim reader2 As MySqlDataReader = selQuery2.ExecuteReader
+            ReDim CLIENTE(max - 1)
             For cont As Integer = 0 To max - 1
                 reader2.Read()
                 ' A supplier with a business name shows as "Name (Surname FirstName)". Without

@@ -58,6 +58,7 @@ Partial Public Class zInsOrdinazione
             Dim counter As Integer
             ' The loop runs NumFor times, using the count from the first query, so CLIENTE must
             ' have room for NumFor entries.
+            ReDim CLIENTE(NumFor - 1)
             For counter = 0 To NumFor - 1
                 PostReader1.Read()
                 ' When RagioneSociale is empty, only the surname and first name are shown, without

@@ -324,6 +324,7 @@ eseguiultimasoris:
             Dim mycommand As New MySqlCommand(myquerycliente, objConnection)
             Dim myReader As MySqlDataReader
             myReader = mycommand.ExecuteReader()
+            ReDim CLIENTE(array - 1)
             For i = 0 To array - 1
                 myReader.Read()
                 ' A customer with a company name shows as "Company (Cognome Nome)". A customer

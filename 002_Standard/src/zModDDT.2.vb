@@ -4,7 +4,7 @@ Imports System.IO
 Partial Public Class zModDDT
     Inherits System.Windows.Forms.Form
 
-    Private objConnectionbis As MySqlConnection
+    Private objConnectionbis As New MySqlConnection("Data Source=" & Principale.TextBoxiIndirizzo.Text & ";Database=" & Principale.TextBoxiDatabase.Text & ";User=" & Principale.TextBoxiUser.Text & ";Password=" & Principale.TextBoxiPassword.Text & ";Connect Timeout=30;")
     Private CLIENTE() As Integer
     Private NumeroRighe As Integer
     Private NumPagine As Integer

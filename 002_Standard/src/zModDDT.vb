@@ -269,6 +269,7 @@ vbErrorHandler:
             Dim rdr As MySqlDataReader = cmd.ExecuteReader
             ' Reads exactly the number of rows counted above, so the count query and this query
             ' must cover the same table and filter.
+            ReDim CLIENTE(i - 1)
             For i1 = 0 To i - 1 Step 1
                 rdr.Read()
                 ' A company name with a surname shows as "RagioneSociale (Cognome Nome)". A blank

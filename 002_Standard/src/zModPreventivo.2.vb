@@ -2,7 +2,7 @@ Imports MySql.Data.MySqlClient
 Partial Public Class zModPreventivo
     Inherits System.Windows.Forms.Form
 
-    Dim objConnectionbis As MySql.Data.MySqlClient.MySqlConnection
+    Dim objConnectionbis As New MySql.Data.MySqlClient.MySqlConnection("Data Source=" & Principale.TextBoxiIndirizzo.Text & ";Database=" & Principale.TextBoxiDatabase.Text & ";User=" & Principale.TextBoxiUser.Text & ";Password=" & Principale.TextBoxiPassword.Text & ";Connect Timeout=30;")
     Dim CLIENTE() As Integer
     Dim NumeroRighe As Integer
     Dim NumPagine As Integer

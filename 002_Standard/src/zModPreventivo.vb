@@ -333,6 +333,7 @@ errLabel:
             objcmd2 = New MySqlCommand(strquery, objConnection)
             Dim objreader As MySqlDataReader = objcmd2.ExecuteReader()
 
+            ReDim CLIENTE(serviziocliente - 1)
             For a As Integer = 0 To serviziocliente - 1
                 objreader.Read()
                 ' A company name and a surname give "company (surname name)". No company gives

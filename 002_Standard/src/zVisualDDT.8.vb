@@ -9,7 +9,7 @@ Imports Microsoft.Office.Interop
 Partial Public Class zVisualDDT
     Inherits System.Windows.Forms.Form
 
-    Private objConnectionbis As MySqlConnection
+    Private objConnectionbis As New MySqlConnection("Data Source=" & Principale.TextBoxiIndirizzo.Text & ";Database=" & Principale.TextBoxiDatabase.Text & ";User=" & Principale.TextBoxiUser.Text & ";Password=" & Principale.TextBoxiPassword.Text & ";Connect Timeout=30;")
 
     Friend WithEvents DataGridView4 As System.Windows.Forms.DataGridView
 

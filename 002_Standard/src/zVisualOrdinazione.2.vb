@@ -56,6 +56,7 @@ Partial Public Class zVisualOrdinazione
         If i > 0 Then
             ' The placeholder takes index 0, so the ID list starts at slot 1.
             ComboBox11.Items.Add("Selezionare Fornitore")
+            ReDim CLIENTE(i)
             CLIENTE(0) = 0
             query = "SELECT ID,RagioneSociale FROM Fornitori ORDER BY RagioneSociale"
             Dim objCommand1 As New MySql.Data.MySqlClient.MySqlCommand(query, objConnection)

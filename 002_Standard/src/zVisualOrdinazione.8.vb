@@ -8,7 +8,7 @@ Partial Public Class zVisualOrdinazione
     ''' Second connection so that a query can run while a reader is still open on objConnection. A
     ''' MySQL connection allows only one open reader at a time.
     ''' </summary>
-    Private objConnectionbis As MySqlConnection
+    Private objConnectionbis As New MySqlConnection("Data Source=" & Principale.TextBoxiIndirizzo.Text & ";Database=" & Principale.TextBoxiDatabase.Text & ";User=" & Principale.TextBoxiUser.Text & ";Password=" & Principale.TextBoxiPassword.Text & ";Connect Timeout=30;")
     Friend WithEvents TextBox1 As System.Windows.Forms.TextBox
     Friend WithEvents Button19 As System.Windows.Forms.Button
     Friend WithEvents ComboBox10 As System.Windows.Forms.ComboBox

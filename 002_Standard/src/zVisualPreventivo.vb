@@ -263,6 +263,7 @@ Err_Handler:
             Dim AddRemoveCommand As New MySqlCommand(query, objConnection)
             Dim MyData As MySqlDataReader = AddRemoveCommand.ExecuteReader()
             ' Exactly as many rows are read as the count query returned just before.
+            ReDim CLIENTE(VarCount - 1)
             For cou As Integer = 0 To VarCount - 1
                 MyData.Read()
                 RagSoc = MyData(1).ToString
