@@ -411,7 +411,131 @@ ErrorHandler:
     End Sub
 
 
+    ''' <summary>
+    ''' Saves the note as zInsDDT saves it on the server: the DDT row, the shop header, the supplier,
+    ''' one ContenutoDDT row per grid line, the transport data in Table02 and the Operazioni entry.
+    ''' </summary>
     Private Sub emettifattura()
+        On Error GoTo ErrorHandler
+
+        Dim cmd As OleDbCommand
+        Dim rs As OleDbDataReader
+        Dim sSQL As String
+        Dim DataFat As Date
+        Dim Fattura As Integer
+
+        numerofattura()
+        If objConnection.State = ConnectionState.Closed Then
+            objConnection.Open()
+        End If
+
+        DataFat = TextBox2.Text
+        sSQL = "INSERT INTO DDT (Numero,Giorno,Mese,Anno,Pagamento,ST,SIN,SIM,ARTIVA,nota01,Numerazione) VALUES (?,?,?,?,?,?,?,?,?,?,?)"
+        cmd = New OleDbCommand(sSQL, objConnection)
+        cmd.Parameters.AddWithValue("@Numero", TextBox1.Text)
+        cmd.Parameters.AddWithValue("@Giorno", DataFat.Day)
+        cmd.Parameters.AddWithValue("@Mese", DataFat.Month)
+        cmd.Parameters.AddWithValue("@Anno", DataFat.Year)
+        cmd.Parameters.AddWithValue("@Pagamento", ComboBox4.Text)
+        cmd.Parameters.AddWithValue("@ST", TextBox15.Text)
+        cmd.Parameters.AddWithValue("@SIN", TextBox16.Text)
+        cmd.Parameters.AddWithValue("@SIM", TextBox17.Text)
+        cmd.Parameters.AddWithValue("@ARTIVA", ComboBox6.Text)
+        cmd.Parameters.AddWithValue("@nota01", TextBox23.Text)
+        cmd.Parameters.AddWithValue("@Numerazione", ComboBox7.Text)
+        cmd.ExecuteNonQuery()
+
+        sSQL = "SELECT max(ID) FROM DDT WHERE Numero=? AND Anno=? AND Numerazione=?"
+        cmd = New OleDbCommand(sSQL, objConnection)
+        cmd.Parameters.AddWithValue("@Numero", TextBox1.Text)
+        cmd.Parameters.AddWithValue("@Anno", DataFat.Year)
+        cmd.Parameters.AddWithValue("@Numerazione", ComboBox7.Text)
+        Fattura = cmd.ExecuteScalar()
+
+        ' The shop header (DatiDDT, read by position) is copied with the note, empty when missing.
+        Dim intestazione(9) As String
+        cmd = New OleDbCommand("SELECT * FROM DatiDDT", objConnection)
+        rs = cmd.ExecuteReader
+        If rs.Read() Then
+            For i As Integer = 0 To 9
+                intestazione(i) = rs.Item(i + 1).ToString
+            Next
+        End If
+        rs.Close()
+        sSQL = "INSERT INTO IntestazioneDDT (Fattura,Nome,Via,N,CAP,Citta,Stato,Piva,CF,Reg,Logo) VALUES (?,?,?,?,?,?,?,?,?,?,?)"
+        cmd = New OleDbCommand(sSQL, objConnection)
+        cmd.Parameters.AddWithValue("@Fattura", Fattura)
+        For i As Integer = 0 To 9
+            cmd.Parameters.AddWithValue("@Campo" & i, If(intestazione(i), ""))
+        Next
+        cmd.ExecuteNonQuery()
+
+        ' The supplier as shown in the form's boxes, which riempidaticlienti filled from Fornitori.
+        Dim Intestazione1 As String
+        If RadioButton1.Checked = True Then
+            Intestazione1 = "R"
+        Else
+            Intestazione1 = "CN"
+        End If
+        sSQL = "INSERT INTO ClienteDDT (Fattura,RagSociale,Cognome,Nome,Via,N,CAP,Città,Piva,CF,Stato,Provincia,Intestazione) VALUES (?,?,?,?,?,?,?,?,?,?,?,?,?)"
+        cmd = New OleDbCommand(sSQL, objConnection)
+        cmd.Parameters.AddWithValue("@Fattura", Fattura)
+        cmd.Parameters.AddWithValue("@RagSociale", TextBox20.Text)
+        cmd.Parameters.AddWithValue("@Cognome", TextBox19.Text)
+        cmd.Parameters.AddWithValue("@Nome", TextBox21.Text)
+        cmd.Parameters.AddWithValue("@Via", TextBox4.Text)
+        cmd.Parameters.AddWithValue("@N", TextBox5.Text)
+        cmd.Parameters.AddWithValue("@CAP", TextBox7.Text)
+        cmd.Parameters.AddWithValue("@Citta", TextBox3.Text)
+        cmd.Parameters.AddWithValue("@Piva", TextBox8.Text)
+        cmd.Parameters.AddWithValue("@CF", TextBox9.Text)
+        cmd.Parameters.AddWithValue("@Stato", TextBox18.Text)
+        cmd.Parameters.AddWithValue("@Provincia", TextBox22.Text)
+        cmd.Parameters.AddWithValue("@Intestazione", Intestazione1)
+        cmd.ExecuteNonQuery()
+
+        ' Grid columns: 0 Un, 1 Quantità, 2 CODICE, 3 Descrizione, 4 PrezzoUni, 6 rate (0 when exempt),
+        ' 7 Sconto. The rate is stored as a fraction, as ModDDT stores it.
+        For indice As Integer = 0 To DataGridView1.RowCount - 1
+            sSQL = "INSERT INTO ContenutoDDT (Fattura,Descrizione,Un,Quantità,PrezzoUni,AliquotaIVA,Sconto,CODICE) VALUES (?,?,?,?,?,?,?,?)"
+            cmd = New OleDbCommand(sSQL, objConnection)
+            cmd.Parameters.AddWithValue("@Fattura", Fattura)
+            cmd.Parameters.AddWithValue("@Descrizione", DataGridView1.Rows(indice).Cells(3).Value.ToString)
+            cmd.Parameters.AddWithValue("@Un", DataGridView1.Rows(indice).Cells(0).Value.ToString)
+            cmd.Parameters.AddWithValue("@Quantita", DataGridView1.Rows(indice).Cells(1).Value.ToString)
+            cmd.Parameters.AddWithValue("@PrezzoUni", DataGridView1.Rows(indice).Cells(4).Value.ToString)
+            cmd.Parameters.AddWithValue("@AliquotaIVA", CStr(DataGridView1.Rows(indice).Cells(6).Value / 100))
+            cmd.Parameters.AddWithValue("@Sconto", DataGridView1.Rows(indice).Cells(7).Value.ToString)
+            cmd.Parameters.AddWithValue("@CODICE", DataGridView1.Rows(indice).Cells(2).Value.ToString)
+            cmd.ExecuteNonQuery()
+        Next
+
+        sSQL = "INSERT INTO Table02 (CampoA1,CampoA2,CampoA3,CampoA4,CampoA5,Data01) VALUES (?,?,?,?,?,?)"
+        cmd = New OleDbCommand(sSQL, objConnection)
+        cmd.Parameters.AddWithValue("@CampoA1", CStr(Fattura))
+        cmd.Parameters.AddWithValue("@CampoA2", TextBox23.Text)
+        cmd.Parameters.AddWithValue("@CampoA3", TextBox26.Text)
+        cmd.Parameters.AddWithValue("@CampoA4", TextBox25.Text)
+        cmd.Parameters.AddWithValue("@CampoA5", TextBox24.Text)
+        cmd.Parameters.AddWithValue("@Data01", DateTimePicker1.Value.Date)
+        cmd.ExecuteNonQuery()
+
+        sSQL = "INSERT INTO Operazioni (Data,Ora,Testo,Utente) VALUES (?,?,?,?);"
+        cmd = New OleDbCommand(sSQL, objConnection)
+        cmd.Parameters.AddWithValue("@Data", CStr(Now.Date))
+        cmd.Parameters.AddWithValue("@Ora", Now.Hour & ":" & Now.Minute)
+        cmd.Parameters.AddWithValue("@Testo", "Emesso il DDT N°" & TextBox1.Text & " del " & TextBox2.Text)
+        cmd.Parameters.AddWithValue("@Utente", Principale.TextBox6.Text)
+        cmd.ExecuteNonQuery()
+
+        If objConnection.State = ConnectionState.Open Then
+            objConnection.Close()
+        End If
+        Exit Sub
+
+ErrorHandler:
+        MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & (Me.Name.ToString) & vbCrLf & "Contattare il Fornitori del Software per segnalare l'errore.")
+        System.IO.File.AppendAllText(Application.StartupPath & "\Error.log", DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & (Me.Name.ToString) & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
     End Sub
 
     Private Sub richiedistampa()

@@ -195,4 +195,43 @@ ERR_RiempiDaBarCode:
     Private Sub ComboBox7_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox7.SelectedIndexChanged
         numerofattura()
     End Sub
+
+    Private Sub InsDDT_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
+        controlloDS()
+    End Sub
+
+    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
+        ModFornitore.MdiParent = Principale
+        ModFornitore.Show()
+    End Sub
+
+    ''' <summary>
+    ''' Writes the row boxes back into the row picked in the grid (DataGridView1_CellClick shows the
+    ''' button), then adds it into the totals as zInsDDT does.
+    ''' </summary>
+    Private Sub Button10_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button10.Click
+        modificariga()
+        aggiornatotali()
+        Button10.Visible = False
+    End Sub
+
+    ''' <summary>
+    ''' Takes the VAT out of the price typed in TextBox12: 120 at rate 20 gives 100.
+    ''' </summary>
+    Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
+        Dim aliquota As Integer
+        If ComboBox3.Text <> "Esente" Then aliquota = ComboBox3.Text
+        TextBox12.Text = Math.Round(TextBox12.Text / (1 + aliquota / 100), 2, MidpointRounding.AwayFromZero)
+        Button4.Enabled = False
+    End Sub
+
+    ''' <summary>
+    ''' Turns the percentage in TextBox14 into the discount over the whole line: price 10, quantity
+    ''' 3 and 5 give 1,50.
+    ''' </summary>
+    Private Sub Button9_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button9.Click
+        TextBox14.Text = Math.Round(TextBox12.Text * TextBox10.Text / 100 * TextBox14.Text, 2, MidpointRounding.AwayFromZero)
+        Button5.Enabled = TextBox14.Text * 1 <= TextBox12.Text * TextBox10.Text
+        Button9.Enabled = False
+    End Sub
 End Class

@@ -260,6 +260,7 @@ Partial Class InsDDT
         Me.Button2.TabIndex = 581
         Me.Button2.Text = "IMMEDIATA"
         Me.Button2.UseVisualStyleBackColor = True
+        Me.Button2.Visible = False
         Me.Label18.AutoSize = True
         Me.Label18.Location = New System.Drawing.Point(133, 520)
         Me.Label18.Name = "Label18"
@@ -784,7 +785,7 @@ Partial Class InsDDT
         Me.Label35.Location = New System.Drawing.Point(12, 615)
         Me.Label35.Name = "Label35"
         Me.Label35.TabIndex = 900
-        Me.Label35.Text = "Label35"
+        Me.Label35.Text = "Numerazione"
         '
         'ComboBox7
         '
@@ -795,6 +796,7 @@ Partial Class InsDDT
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.AutoScroll = True
         Me.BackColor = System.Drawing.SystemColors.Control
+        Me.ClientSize = New System.Drawing.Size(981, 645)
         Me.Controls.Add(Me.Label35)
         Me.Controls.Add(Me.ComboBox7)
         Me.Controls.Add(Me.Button10)

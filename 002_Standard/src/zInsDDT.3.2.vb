@@ -36,11 +36,11 @@ Partial Public Class zInsDDT
         End If
     End Sub
 
-    Private Sub TextBox15_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TextBox15_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox15.TextChanged
 
     End Sub
 
-    Private Sub TextBox16_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TextBox16_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox16.TextChanged
 
     End Sub
 
@@ -49,7 +49,7 @@ Partial Public Class zInsDDT
 
     End Sub
 
-    Private Sub Button10_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button10_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button10.Click
         ' And binds tighter than Or, so this reads as (Button3 enabled And ComboBox4 filled) Or
         ' TextBox20 filled Or (TextBox21 And TextBox19 filled).
         If Button3.Enabled = True And ComboBox4.Text <> "" Or TextBox20.Text <> "" Or TextBox21.Text <> "" And TextBox19.Text <> "" Then

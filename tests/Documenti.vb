@@ -1,0 +1,138 @@
+Imports System.IO
+Imports System.Text
+Imports System.Threading
+Imports MySql.Data.MySqlClient
+Imports NUnit.Framework
+
+' The delivery notes (Contabilità > DDT), quotes and orders (Ordinazioni&Preventivi), each job started
+' from its menu item with the administrator logged in, worked through the form's own controls, on the
+' Access files and, for the z twins, on MariaDB after the switch through ServerRemoto.
+<TestFixture>
+Public Class Documenti
+
+    <Test>
+    Public Sub EmettiDDTScriveIlDocumentoEStampaDueCopie()
+        EmettiDDT(False)
+    End Sub
+
+    <Test>
+    Public Sub zEmettiDDTScriveIlDocumentoSuMariaDB()
+        EmettiDDT(True)
+    End Sub
+
+    Private Shared Sub EmettiDDT(ByVal remota As Boolean)
+        Dim cartella As String = Stampante()
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Inizia(messaggi, remota)
+        Try
+            Dim ddt As Form = Emetti(principale, "EmettiToolStripMenuItem", If(remota, "zInsDDT", "InsDDT"))
+            Assert.AreEqual({"DDT emesso", "Si desidera stampare 2 copie del DDT appena emesso?"}, messaggi.ToArray())
+            Assert.AreEqual("2", Casella(ddt, "TextBox1").Text)
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual("1|" & Now.Year & "|XXX|Riparazione", Leggi(remota, "SELECT Numero,Anno,Pagamento,nota01 FROM DDT"))
+        Assert.AreEqual("Lenti Srl|Bianchi|Mario|Roma", Leggi(remota, "SELECT RagSociale,Cognome,Nome,Città FROM ClienteDDT"))
+        Assert.AreEqual("Montatura|2|50|20" & vbLf & "Astuccio|1|5|0", Leggi(remota, "SELECT Descrizione,Quantità,PrezzoUni,CAST(ROUND(AliquotaIVA*100) AS INTEGER) FROM ContenutoDDT ORDER BY ID"))
+        Assert.AreEqual(2, Pdf(cartella, 2).Length)
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+    End Sub
+
+    ' The program started and logged in (Accedi), switched to MariaDB where remota, with the data of
+    ' Anagrafiche on the storage in use; the messages shown so far are dropped.
+    Private Shared Function Inizia(ByVal messaggi As List(Of String), ByVal remota As Boolean) As Form
+        Dim principale As Form = Accedi(messaggi)
+        If remota Then PassaAMySql(principale)
+        Anagrafiche(remota)
+        messaggi.Clear()
+        Return principale
+    End Function
+
+    ' A document emitted through the Ins form that the menu item voce opens: the second name of its
+    ' list, two rows (2 Montatura at 50,00 and 20%, 1 Astuccio at 5,00 exempt), the reason
+    ' "Riparazione", then EMETTI (Button6). The form is returned.
+    Private Shared Function Emetti(ByVal principale As Form, ByVal voce As String, ByVal nome As String) As Form
+        Premi(principale, voce)
+        Dim documento As Form = Modulo(nome)
+        Scegli(documento, "ComboBox1", 1)
+        Assert.AreEqual("Bianchi", Casella(documento, "TextBox19").Text)
+        Riga(documento, "2", "Montatura", "50,00", "20")
+        Riga(documento, "1", "Astuccio", "5,00", "Esente")
+        Casella(documento, "TextBox23").Text = "Riparazione"
+        Clic(documento, "Button6")
+        Return documento
+    End Function
+
+    ' The rows that sql gives on the Access file, or on the remote database where remota, as
+    ' sqlite3 prints them (fields joined by |, rows by line feeds).
+    Private Shared Function Leggi(ByVal remota As Boolean, ByVal sql As String) As String
+        If Not remota Then Return Sqlite("Database.mdb", sql)
+        Dim righe As New List(Of String)
+        Using cn As New MySqlConnection(Server)
+            cn.Open()
+            Using r As MySqlDataReader = New MySqlCommand(sql, cn).ExecuteReader()
+                While r.Read()
+                    righe.Add(String.Join("|", Enumerable.Range(0, r.FieldCount).Select(Function(i) Convert.ToString(r(i), Globalization.CultureInfo.InvariantCulture))))
+                End While
+            End Using
+        End Using
+        Return String.Join(vbLf, righe)
+    End Function
+
+    Private Const Server As String = "Data Source=127.0.0.1;Database=contabilita;User=ottica;Password=ottica;"
+
+    ' Two suppliers, two clients, a unit, a payment and the shop's header of each document, on the
+    ' Access file or on the remote database.
+    Private Shared Sub Anagrafiche(ByVal remota As Boolean)
+        Dim sql As String = "INSERT INTO Fornitori (RagioneSociale,Cognome,Nome,ResCitta,Mail1) VALUES ('Lenti Srl','Bianchi','Mario','Roma','ordini@lenti.example'),('','Verdi','Luigi','Milano','');" &
+               "INSERT INTO Anagrafica (RagioneSociale,Cognome,Nome) VALUES ('','Rossi','Anna'),('','Neri','Paolo');" &
+               "INSERT INTO Misura (Nome) VALUES ('Pz'); INSERT INTO Pagamento (Nome) VALUES ('Contanti');" &
+               String.Concat({"DatiDDT", "DatiPreventivi", "DatiOrdinazione"}.Select(Function(t) "INSERT INTO " & t & " VALUES (0,'Ottica Prova','Via Roma','1','00100','Roma','Italia','01234567890','','','');"))
+        Leggi(remota, sql)
+    End Sub
+
+    ' The item at indice of the form's list picked, as the user picks it.
+    Private Shared Sub Scegli(ByVal form As Form, ByVal lista As String, ByVal indice As Integer)
+        CType(Casella(form, lista), ComboBox).SelectedIndex = indice
+    End Sub
+
+    ' A button of the form pressed.
+    Private Shared Sub Clic(ByVal form As Form, ByVal pulsante As String)
+        Dim b As Button = Casella(form, pulsante)
+        Assert.IsTrue(b.Enabled AndAlso b.Visible, pulsante)
+        b.PerformClick()
+    End Sub
+
+    ' One row typed into the document's row boxes (quantity, description, unit price, VAT) with the
+    ' first unit of measure, then "Inserisci riga".
+    Private Shared Sub Riga(ByVal form As Form, ByVal quantita As String, ByVal descrizione As String, ByVal prezzo As String, ByVal iva As String)
+        Scegli(form, "ComboBox2", 0)
+        Casella(form, "TextBox10").Text = quantita
+        Casella(form, "TextBox11").Text = descrizione
+        Casella(form, "TextBox12").Text = prezzo
+        CType(Casella(form, "ComboBox3"), ComboBox).SelectedItem = iva
+        Casella(form, "TextBox14").Text = "0,00"
+        Clic(form, "Button5")
+    End Sub
+
+    ' The cups-pdf printer set up to write its PDFs in a fresh folder, which is returned.
+    Private Shared Function Stampante() As String
+        Dim cartella As String = Path.Combine(Application.StartupPath, "Stampe")
+        If Directory.Exists(cartella) Then Directory.Delete(cartella, True)
+        EseguiStub("print", "setup", """" & cartella & """")
+        Return cartella
+    End Function
+
+    ' The PDFs in the printer's folder, once there are quanti of them (a minute at most).
+    Private Shared Function Pdf(ByVal cartella As String, ByVal quanti As Integer) As String()
+        Dim file As String() = {}
+        For i As Integer = 1 To 300
+            file = Directory.GetFiles(cartella, "*.pdf", SearchOption.AllDirectories)
+            If file.Length >= quanti Then Exit For
+            Thread.Sleep(200)
+        Next
+        Thread.Sleep(500)
+        Return file
+    End Function
+
+End Class
