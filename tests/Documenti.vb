@@ -33,8 +33,45 @@ Public Class Documenti
         End Try
         Assert.AreEqual("1|" & Now.Year & "|XXX|Riparazione", Leggi(remota, "SELECT Numero,Anno,Pagamento,nota01 FROM DDT"))
         Assert.AreEqual("Lenti Srl|Bianchi|Mario|Roma", Leggi(remota, "SELECT RagSociale,Cognome,Nome,Città FROM ClienteDDT"))
-        Assert.AreEqual("Montatura|2|50|20" & vbLf & "Astuccio|1|5|0", Leggi(remota, "SELECT Descrizione,Quantità,PrezzoUni,CAST(ROUND(AliquotaIVA*100) AS INTEGER) FROM ContenutoDDT ORDER BY ID"))
+        Assert.AreEqual("Montatura|2|50|0" & vbLf & "Astuccio|1|5|0", Leggi(remota, "SELECT Descrizione,Quantità,PrezzoUni,CAST(ROUND(AliquotaIVA*100) AS INTEGER) FROM ContenutoDDT ORDER BY ID"))
         Assert.AreEqual(2, Pdf(cartella, 2).Length)
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+    End Sub
+
+    <Test>
+    Public Sub ModificaDDTRiscriveRigheEDatiDelTrasporto()
+        ModificaDDT(False)
+    End Sub
+
+    <Test>
+    Public Sub zModificaDDTRiscriveRigheEDatiDelTrasporto()
+        ModificaDDT(True)
+    End Sub
+
+    Private Shared Sub ModificaDDT(ByVal remota As Boolean)
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Inizia(messaggi, remota)
+        Try
+            Emetti(principale, "EmettiToolStripMenuItem", If(remota, "zInsDDT", "InsDDT"))
+            messaggi.Clear()
+            Premi(principale, "ModificaToolStripMenuItem")
+            Dim ddt As Form = Modulo(If(remota, "zModDDT", "ModDDT"))
+            Scegli(ddt, "ComboBox1", 0)
+            Scegli(ddt, "ComboBox9", 0)
+            Scegli(ddt, "ComboBox7", 0)
+            Assert.AreEqual("Bianchi", Casella(ddt, "TextBox19").Text)
+            Assert.AreEqual(2, CType(Casella(ddt, "DataGridView1"), DataGridView).RowCount)
+            Scegli(ddt, "ComboBox8", 0)
+            Riga(ddt, "3", "Lenti", "20,00", "4")
+            Casella(ddt, "TextBox23").Text = "Sostituzione"
+            Clic(ddt, "Button6")
+            Assert.AreEqual({"IL DDT sarà emessa con i dati visualizzati.", "DDT modificato"}, messaggi.ToArray())
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual("Verdi|Luigi|Milano", Leggi(remota, "SELECT Cognome,Nome,Città FROM ClienteDDT"))
+        Assert.AreEqual("Montatura|2" & vbLf & "Astuccio|1" & vbLf & "Lenti|3", Leggi(remota, "SELECT Descrizione,Quantità FROM ContenutoDDT ORDER BY ID"))
+        Assert.AreEqual("Sostituzione", Leggi(remota, "SELECT CampoA2 FROM Table02"))
         Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
     End Sub
 
@@ -91,9 +128,15 @@ Public Class Documenti
         Leggi(remota, sql)
     End Sub
 
-    ' The item at indice of the form's list picked, as the user picks it.
+    ' The item at indice of the form's list picked, as the user picks it: Windows raises
+    ' SelectedIndexChanged also when the item picked is the one already selected.
     Private Shared Sub Scegli(ByVal form As Form, ByVal lista As String, ByVal indice As Integer)
-        CType(Casella(form, lista), ComboBox).SelectedIndex = indice
+        Dim combo As ComboBox = Casella(form, lista)
+        If combo.SelectedIndex <> indice Then
+            combo.SelectedIndex = indice
+        Else
+            GetType(ComboBox).GetMethod("OnSelectedIndexChanged", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(combo, {EventArgs.Empty})
+        End If
     End Sub
 
     ' A button of the form pressed.
@@ -103,15 +146,15 @@ Public Class Documenti
         b.PerformClick()
     End Sub
 
-    ' One row typed into the document's row boxes (quantity, description, unit price, VAT) with the
-    ' first unit of measure, then "Inserisci riga".
+    ' One row typed into the document's row boxes (quantity, description, unit price, and the VAT
+    ' where the form shows its list) with the first unit of measure, then "Inserisci riga".
     Private Shared Sub Riga(ByVal form As Form, ByVal quantita As String, ByVal descrizione As String, ByVal prezzo As String, ByVal iva As String)
         Scegli(form, "ComboBox2", 0)
         Casella(form, "TextBox10").Text = quantita
         Casella(form, "TextBox11").Text = descrizione
         Casella(form, "TextBox12").Text = prezzo
-        CType(Casella(form, "ComboBox3"), ComboBox).SelectedItem = iva
-        Casella(form, "TextBox14").Text = "0,00"
+        Dim aliquote As ComboBox = Casella(form, "ComboBox3")
+        If aliquote.Visible Then aliquote.SelectedItem = iva
         Clic(form, "Button5")
     End Sub
 

@@ -20,7 +20,7 @@ Partial Public Class ModDDT
     Friend WithEvents Button5 As System.Windows.Forms.Button
     Friend WithEvents ComboBox3 As System.Windows.Forms.ComboBox
 
-    Private Sub ComboBox2_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub ComboBox2_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles ComboBox2.KeyPress
         ' Marking the key handled discards it, so the combo text changes only by picking a list
         ' item.
         e.Handled = True
@@ -329,7 +329,7 @@ Errore:
     ''' Here the amount is checked against the price alone, not price times quantity. Button5 can
     ''' therefore change again on the next text edit.
     ''' </summary>
-    Private Sub ComboBox2_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ComboBox2_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboBox2.SelectedIndexChanged
         On Error Resume Next
         Dim importo As Double = CDbl(TextBox14.Text)
         Dim totale As Double = CDbl(TextBox12.Text)

@@ -154,7 +154,7 @@ Partial Public Class ModDDT
         objDataAdapter0 = objusc0.ExecuteScalar()
 
         'CLIENTE
-        sSQL = "SELECT count(*) FROM Fornitori WHERE ID=" & CLIENTE(ComboBox1.SelectedIndex) & ""
+        sSQL = "SELECT count(*) FROM Fornitori WHERE ID=" & CLIENTE(ComboBox8.SelectedIndex) & ""
         ' CLIENTE is indexed by the combo's SelectedIndex. With nothing selected the index is -1
         ' and the array access throws.
         objusc4 = New OleDbCommand(sSQL, objConnection)
@@ -171,7 +171,7 @@ Partial Public Class ModDDT
             Dim pc
             Dim objDataAdapter5 As OleDbDataAdapter
 
-            sSQL = "SELECT * FROM Fornitori WHERE ID=" & CLIENTE(ComboBox1.SelectedIndex) & ""
+            sSQL = "SELECT * FROM Fornitori WHERE ID=" & CLIENTE(ComboBox8.SelectedIndex) & ""
             objCommand5 = New OleDbCommand(sSQL, objConnection)
             objReader5 = objCommand5.ExecuteReader()
             objReader5.Read()

@@ -801,7 +801,7 @@ Partial Class ModDDT
         Me.Label37.Location = New System.Drawing.Point(12, 621)
         Me.Label37.Name = "Label37"
         Me.Label37.TabIndex = 900
-        Me.Label37.Text = "Label37"
+        Me.Label37.Text = "Numerazione"
         '
         'ComboBox10
         '
@@ -811,6 +811,7 @@ Partial Class ModDDT
         Me.ComboBox10.TabIndex = 901
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.AutoScroll = True
+        Me.ClientSize = New System.Drawing.Size(988, 654)
         Me.Controls.Add(Me.Label37)
         Me.Controls.Add(Me.ComboBox10)
         Me.Controls.Add(Me.Button2)

@@ -33,7 +33,7 @@ Partial Public Class zModDDT
     End Sub
 
 
-    Private Sub ComboBox2_KeyPress(sender As Object, e As KeyPressEventArgs)
+    Private Sub ComboBox2_KeyPress(sender As Object, e As KeyPressEventArgs) Handles ComboBox2.KeyPress
         e.Handled = True
     End Sub
 
@@ -293,7 +293,7 @@ Gestione:
         End If
     End Sub
 
-    Private Sub ComboBox2_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub ComboBox2_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboBox2.SelectedIndexChanged
         '----------------------CONTROLLO SE IL TOTALE DELLA QUANTITà è MAGGIORE DEL IMPORTO------------------------------
         On Error Resume Next
 

@@ -128,7 +128,7 @@ Partial Public Class zModDDT
         adapter = cmd222.ExecuteScalar
 
         'AGGIORNAMENTO CLIENTE
-        sqldoppio = "SELECT count(*) FROM Fornitori WHERE ID=" & CLIENTE(ComboBox1.SelectedIndex) & ""
+        sqldoppio = "SELECT count(*) FROM Fornitori WHERE ID=" & Me.CLIENTE(ComboBox8.SelectedIndex) & ""
         cmd333 = New MySqlCommand(sqldoppio, objConnection)
         dr3 = cmd333.ExecuteReader
         dr3.Read()
@@ -138,7 +138,7 @@ Partial Public Class zModDDT
         ' matches and CheckBox2 is ticked. In every other case the fields shown on the form are
         ' saved.
         If (num2 = 1 And CheckBox2.Checked = True) Then
-            sqldoppio = "SELECT * FROM Fornitori WHERE ID=" & CLIENTE(ComboBox1.SelectedIndex) & ""
+            sqldoppio = "SELECT * FROM Fornitori WHERE ID=" & Me.CLIENTE(ComboBox8.SelectedIndex) & ""
             cmd55 = New MySqlCommand(sqldoppio, objConnection)
             dr2 = cmd55.ExecuteReader
             dr2.Read()
@@ -408,8 +408,7 @@ Partial Public Class zModDDT
     End Sub
     ' Funzione per fare in modo che non vengano modificati gli elementi delle tendine
     Private Sub ComboBox1_KeyPress1(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles ComboBox1.KeyPress
-        ' ComboBox1 supplies both the year and the CLIENTE index, so typed text must not replace a
-        ' list item.
+        ' ComboBox1 supplies the year, so typed text must not replace a list item.
         e.Handled = True
     End Sub
 
