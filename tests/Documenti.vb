@@ -55,10 +55,7 @@ Public Class Documenti
             Emetti(principale, "EmettiToolStripMenuItem", If(remota, "zInsDDT", "InsDDT"))
             messaggi.Clear()
             Premi(principale, "ModificaToolStripMenuItem")
-            Dim ddt As Form = Modulo(If(remota, "zModDDT", "ModDDT"))
-            Scegli(ddt, "ComboBox1", 0)
-            Scegli(ddt, "ComboBox9", 0)
-            Scegli(ddt, "ComboBox7", 0)
+            Dim ddt As Form = Carica(If(remota, "zModDDT", "ModDDT"))
             Assert.AreEqual("Bianchi", Casella(ddt, "TextBox19").Text)
             Assert.AreEqual(2, CType(Casella(ddt, "DataGridView1"), DataGridView).RowCount)
             Scegli(ddt, "ComboBox8", 0)
@@ -75,6 +72,34 @@ Public Class Documenti
         Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
     End Sub
 
+    <Test>
+    Public Sub CancellaDDTLoTogliePerNumeroEAnno()
+        CancellaDDT(False)
+    End Sub
+
+    <Test>
+    Public Sub zCancellaDDTLoTogliePerNumeroEAnno()
+        CancellaDDT(True)
+    End Sub
+
+    Private Shared Sub CancellaDDT(ByVal remota As Boolean)
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Inizia(messaggi, remota)
+        Try
+            Emetti(principale, "EmettiToolStripMenuItem", If(remota, "zInsDDT", "InsDDT"))
+            messaggi.Clear()
+            Premi(principale, "CancellaToolStripMenuItem")
+            Dim ddt As Form = Carica(If(remota, "zDelDDT", "DelDDT"))
+            Assert.AreEqual("Lenti Srl", Casella(ddt, "TextBox20").Text)
+            Clic(ddt, "Button6")
+            Assert.AreEqual({"Eliminare il DDT N°1 dell'anno " & Now.Year & " ?", "DDT eliminato"}, messaggi.ToArray())
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual("0|0|0", Leggi(remota, "SELECT (SELECT count(*) FROM DDT),(SELECT count(*) FROM ContenutoDDT),(SELECT count(*) FROM Table02)"))
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+    End Sub
+
     ' The program started and logged in (Accedi), switched to MariaDB where remota, with the data of
     ' Anagrafiche on the storage in use; the messages shown so far are dropped.
     Private Shared Function Inizia(ByVal messaggi As List(Of String), ByVal remota As Boolean) As Form
@@ -83,6 +108,16 @@ Public Class Documenti
         Anagrafiche(remota)
         messaggi.Clear()
         Return principale
+    End Function
+
+    ' The form opened by the menu item just pressed, with the first document of the shop's first
+    ' year and month picked in its lists (anno, mese, numero), as the user picks them.
+    Private Shared Function Carica(ByVal nome As String) As Form
+        Dim documento As Form = Modulo(nome)
+        Scegli(documento, "ComboBox1", 0)
+        Scegli(documento, "ComboBox9", 0)
+        Scegli(documento, "ComboBox7", 0)
+        Return documento
     End Function
 
     ' A document emitted through the Ins form that the menu item voce opens: the second name of its

@@ -14,7 +14,7 @@ Partial Public Class DelDDT
     ''' <summary>
     ''' Discards every typed character, so the text can change only by choosing a list item.
     ''' </summary>
-    Private Sub ComboBox2_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub ComboBox2_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles ComboBox2.KeyPress
         e.Handled = True
     End Sub
 
@@ -295,7 +295,7 @@ errhand:
         End If
     End Sub
 
-    Private Sub ComboBox2_SelectedIndexChanged(sender As Object, e As System.EventArgs)
+    Private Sub ComboBox2_SelectedIndexChanged(sender As Object, e As System.EventArgs) Handles ComboBox2.SelectedIndexChanged
         On Error Resume Next
         ' Here TextBox14 is compared with the unit price alone, not price times quantity as in the
         ' text handlers. With quantity 4 and price 2,50, a value of 10 enables Button5 from the

@@ -789,7 +789,7 @@ Partial Class DelDDT
         Me.Label36.Location = New System.Drawing.Point(12, 620)
         Me.Label36.Name = "Label36"
         Me.Label36.TabIndex = 900
-        Me.Label36.Text = "Label36"
+        Me.Label36.Text = "Numerazione"
         '
         'ComboBox10
         '
@@ -799,6 +799,7 @@ Partial Class DelDDT
         Me.ComboBox10.TabIndex = 901
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.AutoScroll = True
+        Me.ClientSize = New System.Drawing.Size(987, 653)
         Me.Controls.Add(Me.Label36)
         Me.Controls.Add(Me.ComboBox10)
         Me.Controls.Add(Me.TextBox25)
