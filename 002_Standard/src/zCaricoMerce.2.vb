@@ -476,6 +476,7 @@ Label1:
             sqlC = "SELECT ID,Nome FROM Magazzino ORDER BY Nome"
             Dim cmd As MySqlCommand = New MySqlCommand(sqlC, objConnection)
             Dim reader As MySqlDataReader = cmd.ExecuteReader()
+            ReDim MAGAZZINO(conta1 - 1)
             For varC As Integer = 0 To conta1 - 1 Step 1
                 reader.Read()
                 ComboBox1.Items.Add(reader.Item(1))

@@ -1,7 +1,7 @@
 Partial Public Class zCaricoMerce
     Inherits System.Windows.Forms.Form
 
-    Dim objConnection3 As MySql.Data.MySqlClient.MySqlConnection
+    Dim objConnection3 As New MySql.Data.MySqlClient.MySqlConnection("Data Source=" & Principale.TextBoxiIndirizzo.Text & ";Database=" & Principale.TextBoxiDatabase.Text & ";User=" & Principale.TextBoxiUser.Text & ";Password=" & Principale.TextBoxiPassword.Text & ";Connect Timeout=30;")
     Dim NomeLocale As String
     Dim controlloDUE_ZERO As Integer
 

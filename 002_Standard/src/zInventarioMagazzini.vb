@@ -64,6 +64,7 @@ Partial Public Class zInventarioMagazzini
             query = "SELECT ID,Nome FROM Magazzino ORDER BY Nome"
             comando = New MySqlCommand(query, objConnection)
             reader = comando.ExecuteReader
+            ReDim MAGAZZINO(risultato)
 
             ' The loop reads exactly as many rows as the count query returned. MAGAZZINO(i) stays
             ' aligned with item i of ComboBox1.
