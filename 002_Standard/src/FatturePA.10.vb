@@ -28,6 +28,7 @@ Partial Public Class FatturePA
         rdrID.Read()
         ' If DocFtPA has no rows, max(ID) returns DBNull and this assignment to an Integer throws.
         ID = rdrID.Item(0)
+        TextBox9.Text = ID
 
         rdrID.Close()
 

@@ -366,7 +366,7 @@ Partial Public Class FatturePA
         End Try
     End Function
 
-    Private Sub Button53_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button53_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button53.Click
         ' Sending requires the "Fatturazione Plus" flag on the main form to be "SI".
         If Principale.TextBox7.Text <> "SI" Then
             MsgBox("Funzione disponibile solo con l'acquisto del modulo ""Fatturazione Plus"".", MsgBoxStyle.Information)
@@ -395,7 +395,7 @@ Partial Public Class FatturePA
         End If
     End Sub
 
-    Private Sub Button68_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button68_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button68.Click
         ' Fills the recipient with the fixed address of the national exchange system.
         TextBox341.Text = "sdi01@pec.fatturapa.it"
     End Sub
@@ -403,22 +403,22 @@ Partial Public Class FatturePA
     ''' <summary>
     ''' Placeholder text: Enter clears it, Leave puts it back when the box is empty.
     ''' </summary>
-    Private Sub TextBox342_Enter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TextBox342_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox342.Enter
         If TextBox342.Text = "tuo indirizzo pec" Then TextBox342.Text = ""
     End Sub
 
-    Private Sub TextBox342_Leave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TextBox342_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox342.Leave
         If TextBox342.Text = "" Then TextBox342.Text = "tuo indirizzo pec"
     End Sub
 
-    Private Sub TextBox342_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TextBox342_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox342.TextChanged
 
     End Sub
-    Private Sub TextBox343_Enter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TextBox343_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox343.Enter
         If TextBox343.Text = "tua password pec" Then TextBox343.Text = ""
     End Sub
 
-    Private Sub TextBox343_Leave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TextBox343_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox343.Leave
         If TextBox343.Text = "" Then TextBox343.Text = "tua password pec"
     End Sub
 
@@ -426,7 +426,7 @@ Partial Public Class FatturePA
     ''' The placeholder is shown in plain text. A real password is masked unless CheckBox54 is
     ''' ticked.
     ''' </summary>
-    Private Sub TextBox343_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TextBox343_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox343.TextChanged
         If TextBox343.Text = "tua password pec" Then
             TextBox343.UseSystemPasswordChar = False
         ElseIf CheckBox54.Checked = True Then
@@ -436,7 +436,7 @@ Partial Public Class FatturePA
         End If
     End Sub
 
-    Private Sub CheckBox54_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CheckBox54_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox54.CheckedChanged
         If CheckBox54.Checked = True Then
             TextBox343.UseSystemPasswordChar = False
         Else : TextBox343.UseSystemPasswordChar = True
@@ -453,7 +453,7 @@ Partial Public Class FatturePA
         TextBox346.Text = DataGridView23.Item(3, DataGridView23.CurrentRow.Index).Value
     End Sub
 
-    Private Sub Button69_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button69_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button69.Click
         ' Same credential checks as the send button, applied before saving.
         If TextBox342.Text <> "" And TextBox343.Text <> "" And TextBox341.Text <> "" And TextBox341.Text.Contains("@") = True Then
             SaveCredenzialiPEC()

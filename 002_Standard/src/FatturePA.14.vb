@@ -215,11 +215,11 @@ Partial Public Class FatturePA
         ArchiviazioneDomesticaFtPA.Show()
     End Sub
 
-    Private Sub Panel112_Paint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs)
+    Private Sub Panel112_Paint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Panel112.Paint
 
     End Sub
 
-    Private Sub Button73_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button73_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button73.Click
         Call SaveImpostazioniPEC()
     End Sub
 
@@ -227,7 +227,7 @@ Partial Public Class FatturePA
 
     End Sub
 
-    Private Sub Button71_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button71_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button71.Click
         ' Principale.TextBox7 = "SI" unlocks the Fatturazione Plus functions; anything else stops
         ' here.
         If Not Principale.TextBox7.Text = "SI" Then
@@ -261,7 +261,7 @@ Partial Public Class FatturePA
         PrintPreviewDialog1.ShowDialog()
     End Sub
 
-    Private Sub Button70_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button70_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button70.Click
         If Not Principale.TextBox7.Text = "SI" Then
             MsgBox("Funzione disponibile solo con l'acquisto del modulo ""Fatturazione Plus"".", MsgBoxStyle.Information)
             Exit Sub
@@ -338,7 +338,7 @@ Partial Public Class FatturePA
     End Sub
 
 
-    Private Sub CheckBox50_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CheckBox50_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox50.CheckedChanged
 
     End Sub
 

@@ -62,7 +62,7 @@ Partial Public Class FatturePA
         Return ax
     End Function
 
-    Private Sub FatturePA_Load(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub FatturePA_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Dim urlfile As String
 
         If File.Exists(Application.StartupPath & "\FTPADB.mdb") = False Then
@@ -111,7 +111,7 @@ Partial Public Class FatturePA
         End If
     End Sub
 
-    Private Sub FatturePA_Shown(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub FatturePA_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
         RiempiGrigliaDocumenti()
         RiempiComboIDPaese()
         ComboBox4.Items.Add("SU")

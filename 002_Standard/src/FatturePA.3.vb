@@ -80,6 +80,7 @@ Partial Public Class FatturePA
             ' CLIENTE entries. Both must follow the same sort.
             Sql_t = "SELECT ID,RagioneSociale,Cognome,Nome FROM Anagrafica ORDER BY RagioneSociale, Cognome, Nome"
             cmd_t = New OleDb.OleDbCommand(Sql_t, objConnection) : rsT = cmd_t.ExecuteReader()
+            ReDim CLIENTE(contarighe)
             For t = 0 To contarighe - 1 : rsT.Read()
                 ' A company name gives "RagioneSociale (Cognome Nome)", e.g. "Rossi Srl (Rossi
                 ' Mario)". Otherwise the label is just "Cognome Nome".

@@ -505,7 +505,7 @@ Partial Public Class FatturePA
         Return True
     End Function
 
-    Private Sub Panel42_Paint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs)
+    Private Sub Panel42_Paint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Panel42.Paint
 
     End Sub
 
@@ -534,11 +534,11 @@ Partial Public Class FatturePA
     End Sub
 
 
-    Private Sub ComboBox25_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub ComboBox25_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles ComboBox25.KeyPress
         e.Handled = True
     End Sub
 
-    Private Sub TextBox178_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TextBox178_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox178.TextChanged
         ' Any text here resets TextBox179 to "0.00" and enables TextBox183. Emptying it disables
         ' and clears TextBox183.
         If TextBox178.Text <> "" Then

@@ -437,10 +437,10 @@ Partial Public Class FatturePA
     Private Sub TextBox41_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox41.TextChanged
         AssegnaNumeroDettaglioLinea()
     End Sub
-    Private Sub DataGridView2_CellContentClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
+    Private Sub DataGridView2_CellContentClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView2.CellContentClick
 
     End Sub
-    Private Sub DataGridView2_CellMouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellMouseEventArgs)
+    Private Sub DataGridView2_CellMouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellMouseEventArgs) Handles DataGridView2.CellMouseDown
         If e.Button = Windows.Forms.MouseButtons.Right Then
             If MsgBox("ATTENZIONE!!!" & vbCrLf & _
             "Eliminare i Dettagli Linea ID_Riga " & DataGridView2.Item(0, DataGridView2.CurrentRow.Index).Value & "?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
@@ -540,7 +540,7 @@ Partial Public Class FatturePA
         TabControl5.SelectedTab = TabPage25
         MsgBox("Dati Inseriti.", MsgBoxStyle.Information)
     End Sub
-    Private Sub DataGridView3_CellMouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellMouseEventArgs)
+    Private Sub DataGridView3_CellMouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellMouseEventArgs) Handles DataGridView3.CellMouseDown
         If e.Button = Windows.Forms.MouseButtons.Right Then
             If MsgBox("ATTENZIONE!!!" & vbCrLf & _
             "Eliminare il Codice Articolo ID_Riga " & DataGridView3.Item(0, DataGridView3.CurrentRow.Index).Value & "?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then

@@ -225,7 +225,7 @@ Partial Public Class FatturePA
 
     End Sub
 
-    Private Sub DateTimePicker17_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub DateTimePicker17_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DateTimePicker17.ValueChanged
 
         Dim SubMese As String = ""
         Dim SubGiorno As String = ""
@@ -244,7 +244,7 @@ Partial Public Class FatturePA
 
     End Sub
 
-    Private Sub DateTimePicker18_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub DateTimePicker18_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DateTimePicker18.ValueChanged
 
         Dim SubMese As String = ""
         Dim SubGiorno As String = ""
@@ -261,7 +261,7 @@ Partial Public Class FatturePA
 
     End Sub
 
-    Private Sub DateTimePicker19_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub DateTimePicker19_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DateTimePicker19.ValueChanged
 
         Dim SubMese As String = ""
         Dim SubGiorno As String = ""
@@ -278,7 +278,7 @@ Partial Public Class FatturePA
 
     End Sub
 
-    Private Sub DateTimePicker20_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub DateTimePicker20_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DateTimePicker20.ValueChanged
 
         Dim SubMese As String = ""
         Dim SubGiorno As String = ""
@@ -334,13 +334,13 @@ Partial Public Class FatturePA
 
     End Sub
 
-    Private Sub ComboBox33_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub ComboBox33_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles ComboBox33.KeyPress
 
         e.KeyChar = Convert.ToChar(Maius(Asc(e.KeyChar))).ToString()
 
     End Sub
 
-    Private Sub ComboBox33_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ComboBox33_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox33.SelectedIndexChanged
 
     End Sub
 
@@ -435,7 +435,7 @@ Partial Public Class FatturePA
 
     End Sub
 
-    Private Sub DataGridView21_CellMouseDown(ByVal sender As Object, ByVal e As DataGridViewCellMouseEventArgs)
+    Private Sub DataGridView21_CellMouseDown(ByVal sender As Object, ByVal e As DataGridViewCellMouseEventArgs) Handles DataGridView21.CellMouseDown
 
         If e.Button = Windows.Forms.MouseButtons.Right Then
             If MsgBox("ATTENZIONE!!!" & vbNewLine & "Eliminare Dati Pagamento ID_Riga " & DataGridView21.Item(0, DataGridView21.CurrentRow.Index).Value & "?", vbYesNo) = vbYes Then
@@ -445,7 +445,7 @@ Partial Public Class FatturePA
 
     End Sub
 
-    Private Sub DataGridView22_CellMouseDown(ByVal sender As Object, ByVal e As DataGridViewCellMouseEventArgs)
+    Private Sub DataGridView22_CellMouseDown(ByVal sender As Object, ByVal e As DataGridViewCellMouseEventArgs) Handles DataGridView22.CellMouseDown
 
         If e.Button = Windows.Forms.MouseButtons.Right Then
             If MsgBox("ATTENZIONE!!!" & vbNewLine & "Eliminare Allegato ID_Riga " & DataGridView22.Item(0, DataGridView22.CurrentRow.Index).Value & "?", vbYesNo) = vbYes Then
@@ -539,7 +539,7 @@ Partial Public Class FatturePA
 
     End Sub
 
-    Private Sub NumericUpDown4_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub NumericUpDown4_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NumericUpDown4.ValueChanged
 
         Try
             ' NumericUpDown4 is in seconds and Interval is in milliseconds, so 2.5 becomes 2500.
