@@ -13,7 +13,7 @@ Partial Public Class SistemaTSGestione
     'Non eliminare---------------------------------------------------------------------------------
     '----------------------------------------------------------------------------------------------
 
-    Public sTestEndpointPDF As String
+    Public sTestEndpointPDF As String = Principale.EndPointPDF
 
     Friend WithEvents DataGridView1 As System.Windows.Forms.DataGridView
     Friend WithEvents TextBox4 As System.Windows.Forms.TextBox

@@ -19,7 +19,7 @@ Partial Public Class SistemaTSRapido
 
     Dim CodFiscP As String
     Dim PivaP As String
-    Dim RagSociale As String
+    Dim RagSociale As String = ""
     Dim Indirizzo As String
     Dim Nciv As String
     Dim CAP As String

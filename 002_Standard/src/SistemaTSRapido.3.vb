@@ -392,7 +392,7 @@ errFound:
 
         Dim iDspesa As String
 
-        iDspesa = ComboBox2.Text.Substring(0, 2)
+        iDspesa = Mid(ComboBox2.Text, 1, 2)
 
         TextBox2.Text = iDspesa
 

@@ -23,7 +23,7 @@ Partial Public Class SistemaTSRapido
 
 #Region "70%Rapido"
 
-    Public sTestEndpointPDF As String
+    Public sTestEndpointPDF As String = Principale.EndPointPDF
 
     Private Sub RecuperaDettaglioErrore(ByVal nroProtocollo As String)
 

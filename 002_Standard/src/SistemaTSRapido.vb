@@ -107,14 +107,15 @@ Partial Public Class SistemaTSRapido
     End Sub
 
 
-    Private Sub SistemaTSRapido_Load(sender As Object, e As EventArgs)
+    Private Sub SistemaTSRapido_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        OSVersion = Environment.OSVersion.Version.Major
         If Not Directory.Exists(Application.StartupPath & "\SistemaTS\") Then
             Directory.CreateDirectory(Application.StartupPath & "\SistemaTS\")
 
         End If
     End Sub
 
-    Private Sub SistemaTSRapido_Shown(sender As Object, e As EventArgs)
+    Private Sub SistemaTSRapido_Shown(sender As Object, e As EventArgs) Handles MyBase.Shown
         If Not File.Exists(Application.StartupPath & "\SanitelCF.cer") Then
             Try
                 Cursor.Current = Cursors.WaitCursor

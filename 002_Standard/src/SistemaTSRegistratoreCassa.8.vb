@@ -17,7 +17,7 @@ Partial Public Class SistemaTSRegistratoreCassa
     Inherits System.Windows.Forms.Form
 
     Dim Operazione As String
-    Public sTestEndpointPDF As String
+    Public sTestEndpointPDF As String = Principale.EndPointPDF
 
     Dim NomeCassa As String
 

@@ -6,8 +6,10 @@
 '   /DettaglioErrori730         answers with the error details (zipped CSV) of a stored protocol;
 '   /RicevutaPdf730             answers with a PDF receipt made from a stored protocol.
 ' SOAP 1.1, text or MTOM as the request comes. The Basic authorization header must be present; its
-' credentials are accepted as given.
-' Use: mono SistemaTS.exe [folder] [port] [certificate.pfx]   (defaults: SistemaTS-archivio, 8730, plain HTTP)
+' credentials are accepted as given. The PIN and the fiscal codes in the files come encrypted with
+' SanitelCF.cer: they must decrypt with its private key (sanitelcf.pfx, which "setup" makes).
+' Use: mono SistemaTS.exe [folder] [port] [certificate.pfx] [sanitelcf.pfx]
+'      (defaults: SistemaTS-archivio, 8730, plain HTTP, sanitelcf.pfx beside the certificate)
 ' The program's clients use transport security: give the certificate that "setup" in this folder makes
 ' for localhost (and has Mono trust), and point the program's Sistema TS endpoints at https://localhost:port/...
 
@@ -25,12 +27,15 @@ Module Programma
 
     Public Cartella As String = "SistemaTS-archivio"
     Dim Certificato As X509Certificate2
+    Public Sanitel As System.Security.Cryptography.RSACryptoServiceProvider
 
     Sub Main(ByVal args As String())
         Dim porta As Integer = 8730
         If args.Length > 0 Then Cartella = args(0)
         If args.Length > 1 Then porta = CInt(args(1))
         If args.Length > 2 Then Certificato = New X509Certificate2(args(2), "")
+        Dim chiave As String = If(args.Length > 3, args(3), If(args.Length > 2, Path.Combine(Path.GetDirectoryName(Path.GetFullPath(args(2))), "sanitelcf.pfx"), ""))
+        If File.Exists(chiave) Then Sanitel = CType(New X509Certificate2(chiave, "", X509KeyStorageFlags.Exportable).PrivateKey, System.Security.Cryptography.RSACryptoServiceProvider)
         Directory.CreateDirectory(Cartella)
 
         ' Loopback only; IPv6 too where the machine has it, since "localhost" may resolve to ::1.

@@ -37,6 +37,17 @@ Module Servizi
         End Try
     End Function
 
+    ' The text that the program encrypted with SanitelCF.cer (RSA, PKCS#1 v1.5, base64), decrypted with
+    ' the stand-in's private key; "" when it is missing or was not encrypted with that key.
+    Public Function Decifra(ByVal valore As String) As String
+        If Not Base64Valido(valore) OrElse Programma.Sanitel Is Nothing Then Return ""
+        Try
+            Return Encoding.ASCII.GetString(Programma.Sanitel.Decrypt(Convert.FromBase64String(valore), False))
+        Catch ex As Security.Cryptography.CryptographicException
+            Return ""
+        End Try
+    End Function
+
     Private Function DataValida(ByVal valore As String) As Boolean
         Dim d As Date
         Return Date.TryParseExact(valore, New String() {"yyyy-MM-dd", "yyyy-M-d"}, CultureInfo.InvariantCulture, DateTimeStyles.None, d)
@@ -60,8 +71,8 @@ Module Servizi
         Dim idErrore As String = ""
         Dim descrizione As String = ""
 
-        If Not Base64Valido(Testo(richiesta, "pincodeInvianteCifrato")) Then
-            idErrore = "E01" : descrizione = "pincodeInvianteCifrato mancante o non in base64"
+        If Decifra(Testo(richiesta, "pincodeInvianteCifrato")) = "" Then
+            idErrore = "E01" : descrizione = "pincodeInvianteCifrato mancante o non cifrato con SanitelCF"
         ElseIf Not (cf.Length = 16 OrElse (cf.Length = 11 AndAlso cf.All(AddressOf Char.IsDigit))) OrElse Not cf.All(AddressOf Char.IsLetterOrDigit) Then
             idErrore = "E02" : descrizione = "datiProprietario: cfProprietario mancante o non valido"
         ElseIf regione = "" OrElse asl = "" OrElse ssa = "" Then
@@ -83,7 +94,7 @@ Module Servizi
                 End Using
                 If xml.DocumentElement.LocalName <> "precompilata" Then Throw New InvalidDataException("elemento radice diverso da precompilata")
                 Dim p As XmlNode = xml.DocumentElement.SelectSingleNode("*[local-name()='proprietario']")
-                If p Is Nothing OrElse Testo(p, "cfProprietario") = "" Then Throw New InvalidDataException("proprietario o cfProprietario mancante nel file")
+                If p Is Nothing OrElse Decifra(Testo(p, "cfProprietario")).ToUpper <> cf Then Throw New InvalidDataException("proprietario o cfProprietario (cifrato) mancante o diverso da datiProprietario nel file")
                 If Testo(p, "codiceRegione") <> regione OrElse Testo(p, "codiceAsl") <> asl OrElse Testo(p, "codiceSSA") <> ssa Then
                     Throw New InvalidDataException("proprietario del file diverso da datiProprietario")
                 End If
@@ -116,7 +127,8 @@ Module Servizi
                 If Testo(d, "idSpesa/numDocumentoFiscale/dispositivo") = "" Then errori.Add("E103;idSpesa/numDocumentoFiscale/dispositivo mancante")
                 If Testo(d, "idSpesa/numDocumentoFiscale/numDocumento") = "" Then errori.Add("E104;idSpesa/numDocumentoFiscale/numDocumento mancante")
                 If Not DataValida(Testo(d, "dataPagamento")) Then errori.Add("E105;dataPagamento mancante o non valida (aaaa-mm-gg)")
-                If Not {"I", "V", "R"}.Contains(Testo(d, "flagOperazione")) Then errori.Add("E106;flagOperazione diverso da I, V, R")
+                If Not {"I", "V", "R", "C"}.Contains(Testo(d, "flagOperazione")) Then errori.Add("E106;flagOperazione diverso da I, V, R, C")
+                If Testo(d, "cfCittadino") <> "" AndAlso Decifra(Testo(d, "cfCittadino")).Length <> 16 Then errori.Add("E110;cfCittadino non cifrato con SanitelCF o non di 16 caratteri")
                 Dim voci As XmlNodeList = d.SelectNodes("*[local-name()='voceSpesa']")
                 If voci.Count = 0 Then errori.Add("E107;nessuna voceSpesa")
                 For Each v As XmlNode In voci
@@ -156,8 +168,8 @@ Module Servizi
         Dim protocollo As String = Testo(richiesta, "protocollo")
         Dim cartella As String = CartellaProtocollo(protocollo)
         r.Xml.Append("<d:DatiOutputRichiesta xmlns:d=""" & NsDettaglio & """>")
-        If Not Base64Valido(Testo(richiesta, "pinCode")) Then
-            Negativo(r, "1", "PIN01", "pinCode mancante o non in base64")
+        If Decifra(Testo(richiesta, "pinCode")) = "" Then
+            Negativo(r, "1", "PIN01", "pinCode mancante o non cifrato con SanitelCF")
         ElseIf cartella = "" Then
             Negativo(r, "1", "PR01", "Protocollo " & protocollo & " non trovato")
         Else
@@ -189,8 +201,8 @@ Module Servizi
         Dim protocollo As String = Testo(richiesta, "DatiInput/protocollo")
         Dim cartella As String = CartellaProtocollo(protocollo)
         r.Xml.Append("<p:RicevutaPdfResponse xmlns:p=""" & NsPdf & """><p:DatiOutput>")
-        If Not Base64Valido(Testo(richiesta, "DatiInput/pinCode")) Then
-            Negativo(r, "1", "PIN01", "pinCode mancante o non in base64")
+        If Decifra(Testo(richiesta, "DatiInput/pinCode")) = "" Then
+            Negativo(r, "1", "PIN01", "pinCode mancante o non cifrato con SanitelCF")
         ElseIf cartella = "" Then
             Negativo(r, "1", "PR01", "Protocollo " & protocollo & " non trovato")
         Else
