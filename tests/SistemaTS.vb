@@ -42,32 +42,20 @@ Public Class SistemaTS
         Dim servizio As Process = AvviaServizio()
         Dim messaggi As New List(Of String)
         Dim principale As Form = Accedi(messaggi)
-        Dim tessera As Timer = RispondiTessera("RSSMRA80A01H501U")
+        Dim tessera As Timer = RispondiDialoghi()
         Dim protocollo As String
         Try
             Sqlite("Database.mdb", Proprietario)
-            Premi(principale, "InvioRapidoToolStripMenuItem")
-            Dim rapido As Form = Modulo("SistemaTSRapido")
-            Attendi(Function() rapido.Visible)
-            CType(Casella(rapido, "Button6"), Button).PerformClick() ' the health card, swiped
-            Assert.AreEqual("RSSMRA80A01H501U", Casella(rapido, "TextBox20").Text)
-            Casella(rapido, "TextBox23").Text = "15" ' receipt number
-            Casella(rapido, "TextBox21").Text = "2" ' cash register
+            Dim rapido As Form = ApriInoltro(principale, "15")
             Dim righe As DataGridView = Casella(rapido, "DataGridView2")
-            For Each riga As Object() In {New Object() {"Occhiali da vista", 1, 120.5D}, New Object() {"Lenti a contatto", 3, 15D}, New Object() {"Liquido", 1, 8D}}
-                Casella(rapido, "TextBox1").Text = riga(0)
-                CType(Casella(rapido, "NumericUpDown1"), NumericUpDown).Value = riga(1)
-                CType(Casella(rapido, "NumericUpDown2"), NumericUpDown).Value = riga(2)
-                CType(Casella(rapido, "ComboBox2"), ComboBox).SelectedItem = "AD - Marchio CE"
-                CType(Casella(rapido, "Button1"), Button).PerformClick() ' AGGIUNGI
-            Next
+            Riga(rapido, "Occhiali da vista", 1, 120.5D)
+            Riga(rapido, "Lenti a contatto", 3, 15D)
+            Riga(rapido, "Liquido", 1, 8D)
             ' The second line modified (2 pairs of lenses), the third deleted.
-            righe.CurrentCell = righe.Rows(1).Cells(1)
-            rapido.GetType().GetMethod("DataGridView2_CellClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(rapido, {righe, New DataGridViewCellEventArgs(1, 1)})
+            Seleziona(rapido, righe, 1)
             CType(Casella(rapido, "NumericUpDown1"), NumericUpDown).Value = 2
             CType(Casella(rapido, "Button2"), Button).PerformClick() ' MODIFICA
-            righe.CurrentCell = righe.Rows(2).Cells(1)
-            rapido.GetType().GetMethod("DataGridView2_CellClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(rapido, {righe, New DataGridViewCellEventArgs(1, 2)})
+            Seleziona(rapido, righe, 2)
             CType(Casella(rapido, "Button3"), Button).PerformClick() ' ELIMINA
             Assert.AreEqual(2, righe.RowCount)
             StringAssert.Contains("<numDocumento>15</numDocumento>", Casella(rapido, "TextBox8").Text)
@@ -76,13 +64,8 @@ Public Class SistemaTS
             CType(Casella(rapido, "Button5"), Button).PerformClick()
             Assert.AreEqual("Impossibile procedere. Nessun Collegamento Internet!", messaggi.Last())
             messaggi.Clear()
-            Dim esito As Integer = Esegui(rapido, "InvioDati")
-            Assert.AreNotEqual(0, esito, String.Join(" / ", messaggi))
-            If Not CBool(Esegui(rapido, "GiàEmesso")) Then Esegui(rapido, "SalvaVendita")
-            Esegui(rapido, "SalvaOperazione", esito)
-            Esegui(rapido, "Resetstart")
+            protocollo = Invia(rapido, messaggi)
             StringAssert.StartsWith("ESITO:000 Invio accolto", messaggi(0))
-            protocollo = Sqlite("Database.mdb", "SELECT Protocollo FROM SistemaTSEsito")
             ' RICHIEDI RICEVUTA PDF, behind the same check.
             Esegui(rapido, "RichiediDPF")
         Finally
@@ -101,6 +84,72 @@ Public Class SistemaTS
         StringAssert.Contains("Protocollo: " & protocollo, File.ReadAllText(pdf))
     End Sub
 
+    <Test>
+    Public Sub GestioneTrasmissioneDatiElencaCorreggeEsportaERitiraIPdf()
+        Dim servizio As Process = AvviaServizio()
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Accedi(messaggi)
+        Dim dialoghi As Timer = RispondiDialoghi()
+        Dim cartella As String = Path.Combine(Application.StartupPath, "SistemaTSEsportati")
+        If Directory.Exists(cartella) Then Directory.Delete(cartella, True)
+        Directory.CreateDirectory(cartella)
+        Dim protocolli As New List(Of String)
+        Dim elenco As DataGridView
+        Try
+            Sqlite("Database.mdb", Proprietario)
+            ' Two receipts sent from Inoltro Scontrino STS; a third sale, with no card, never sent.
+            Dim rapido As Form = ApriInoltro(principale, "15")
+            CType(Casella(rapido, "Button7"), Button).PerformClick() ' Imposta Cassa: 2
+            Riga(rapido, "Occhiali da vista", 1, 120.5D)
+            protocolli.Add(Invia(rapido, messaggi))
+            CType(Casella(rapido, "Button6"), Button).PerformClick()
+            Casella(rapido, "TextBox23").Text = "16"
+            Riga(rapido, "Lenti a contatto", 2, 15D)
+            protocolli.Add(Invia(rapido, messaggi))
+            rapido.Close()
+            Sqlite("Database.mdb", "INSERT INTO StoricoListaVendite (IDLista,IDMerce,Descrizione,Qta,PrezzoUnitario,CodiceInterno,CH,IVA,DataLista,ModPag,NumScontrino,IDCliente,TesseraSanitaria,TipoSpesa,NumeroCassa) VALUES (3,0,'Montatura',1,80,'00000','S','0',date('now','localtime'),'Contanti','17',0,'','AD','2')")
+
+            Premi(principale, "InvioDatiToolStripMenuItem")
+            Dim gestione As Form = Modulo("SistemaTSGestione")
+            Attendi(Function() gestione.Visible)
+            elenco = Casella(gestione, "DataGridView1")
+            Assert.AreEqual(3, elenco.RowCount)
+            Assert.AreEqual({"Invio", "Invio", "Nessuna"}, elenco.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells(7).Value).ToArray())
+
+            ' The third sale: its health card given (swiped, then SALVA TESSERA answered Yes), then exported.
+            Seleziona(gestione, elenco, 2)
+            Assert.AreEqual("17", Casella(gestione, "TextBox23").Text)
+            Tessera = "BNCLRA85M41F205T"
+            CType(Casella(gestione, "Button6"), Button).PerformClick()
+            CType(Casella(gestione, "Button2"), Button).PerformClick()
+            Assert.AreEqual("BNCLRA85M41F205T", elenco.Rows(2).Cells(2).Value)
+            CType(Casella(gestione, "FolderBrowserDialog1"), FolderBrowserDialog).SelectedPath = cartella
+            CType(Casella(gestione, "Button18"), Button).PerformClick() ' ESPORTA SCONTRINI XLS
+
+            ' The first receipt: its outcome shown, its PDF receipt fetched (behind the internet check).
+            Seleziona(gestione, elenco, 0)
+            Assert.AreEqual(protocolli(0), Casella(gestione, "TextBox28").Text)
+            Esegui(gestione, "RichiediDPF")
+            ' SCARICA TUTTI I PDF: one for each protocol of the list.
+            CType(Casella(gestione, "FolderBrowserDialog2"), FolderBrowserDialog).SelectedPath = cartella
+            CType(Casella(gestione, "Button67"), Button).PerformClick()
+            Assert.AreEqual("Operazione completata! PDF pronti:2 - NON pronti:0", messaggi.Last(), String.Join(" / ", messaggi))
+        Finally
+            dialoghi.Stop()
+            Esci(principale)
+            servizio.Kill()
+        End Try
+        Assert.AreEqual("BNCLRA85M41F205T", Sqlite("Database.mdb", "SELECT TesseraSanitaria FROM StoricoListaVendite WHERE IDLista=3"))
+        Dim xls As String() = Directory.GetFiles(cartella, "FileXLS_*.xls")
+        Assert.AreEqual(1, xls.Length)
+        Assert.AreEqual({"NumeroScontrino" & vbTab & "DataScontrino" & vbTab & "Importo" & vbTab & "Dispositivo" & vbTab & "CodiceFiscale",
+                         " 17" & vbTab & Date.Today.ToString("dd/MM/yyyy") & vbTab & "80,00" & vbTab & "2" & vbTab & "BNCLRA85M41F205T"}, File.ReadAllLines(xls(0)))
+        StringAssert.Contains("Protocollo: " & protocolli(0), File.ReadAllText(Path.Combine(Application.StartupPath, "SistemaTS", "Ric_" & protocolli(0) & ".pdf")))
+        For Each p As String In protocolli
+            StringAssert.Contains("Protocollo: " & p, File.ReadAllText(Path.Combine(cartella, "Esito_" & p & ".pdf")))
+        Next
+    End Sub
+
     ' The Sistema TS stand-in started on https://localhost:8730, its archive empty, with the key pair
     ' that "setup" makes; SanitelCF.cer is put in the program's folder, as the program downloads it.
     Private Function AvviaServizio() As Process
@@ -113,20 +162,67 @@ Public Class SistemaTS
         Return servizio
     End Function
 
-    ' A timer that answers the program's prompt for the health card ("Strisciare la Tessera
-    ' Sanitaria:") with the code given, as the card reader types it.
-    Private Function RispondiTessera(ByVal codice As String) As Timer
+    ' The health card that the card reader types when the program asks for it.
+    Private Tessera As String
+
+    ' A timer that answers the program's own dialogs: the prompt for the health card ("Strisciare la
+    ' Tessera Sanitaria:") with Tessera, as the card reader types it, and a folder dialog with OK on
+    ' the folder set beforehand.
+    Private Function RispondiDialoghi() As Timer
+        Tessera = "RSSMRA80A01H501U"
         Dim timer As New Timer With {.Interval = 100}
         AddHandler timer.Tick, Sub()
                                    For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
-                                       If f.GetType() Is GetType(Form) AndAlso f.Visible AndAlso f.Controls.OfType(Of Label).Any(Function(l) l.Text.StartsWith("Strisciare")) Then
-                                           f.Controls.OfType(Of TextBox).Single().Text = codice
+                                       If Not f.Visible Then Continue For
+                                       If f.GetType() Is GetType(Form) AndAlso f.Controls.OfType(Of Label).Any(Function(l) l.Text.StartsWith("Strisciare")) Then
+                                           f.Controls.OfType(Of TextBox).Single().Text = Tessera
+                                           f.DialogResult = DialogResult.OK
+                                       ElseIf f.GetType().FullName.EndsWith("DialogForm") Then
                                            f.DialogResult = DialogResult.OK
                                        End If
                                    Next
                                End Sub
         timer.Start()
         Return timer
+    End Function
+
+    ' Inoltro Scontrino STS opened from its menu item, the health card swiped, the receipt number
+    ' given and the cash register 2.
+    Private Function ApriInoltro(ByVal principale As Form, ByVal numero As String) As Form
+        Premi(principale, "InvioRapidoToolStripMenuItem")
+        Dim rapido As Form = Modulo("SistemaTSRapido")
+        Attendi(Function() rapido.Visible)
+        CType(Casella(rapido, "Button6"), Button).PerformClick() ' INSERISCI TESSERA SANITARIA
+        Assert.AreEqual(Tessera, Casella(rapido, "TextBox20").Text)
+        Casella(rapido, "TextBox23").Text = numero
+        Casella(rapido, "TextBox21").Text = "2"
+        Return rapido
+    End Function
+
+    ' A line of the receipt (type AD, CE marked device) added with AGGIUNGI.
+    Private Sub Riga(ByVal rapido As Form, ByVal descrizione As String, ByVal quantita As Integer, ByVal prezzo As Decimal)
+        Casella(rapido, "TextBox1").Text = descrizione
+        CType(Casella(rapido, "NumericUpDown1"), NumericUpDown).Value = quantita
+        CType(Casella(rapido, "NumericUpDown2"), NumericUpDown).Value = prezzo
+        CType(Casella(rapido, "ComboBox2"), ComboBox).SelectedItem = "AD - Marchio CE"
+        CType(Casella(rapido, "Button1"), Button).PerformClick()
+    End Sub
+
+    ' A row of the grid clicked.
+    Private Sub Seleziona(ByVal form As Form, ByVal griglia As DataGridView, ByVal riga As Integer)
+        griglia.CurrentCell = griglia.Rows(riga).Cells(1)
+        form.GetType().GetMethod(griglia.Name & "_CellClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(form, {griglia, New DataGridViewCellEventArgs(1, riga)})
+    End Sub
+
+    ' What INVIA does behind the internet and demo checks (SistemaTSRapido.Button5_Click): the
+    ' sending, then the sale and the operation saved and the form reset. The protocol received.
+    Private Function Invia(ByVal rapido As Form, ByVal messaggi As List(Of String)) As String
+        Dim esito As Integer = Esegui(rapido, "InvioDati")
+        Assert.AreNotEqual(0, esito, String.Join(" / ", messaggi))
+        If Not CBool(Esegui(rapido, "GiàEmesso")) Then Esegui(rapido, "SalvaVendita")
+        Esegui(rapido, "SalvaOperazione", esito)
+        Esegui(rapido, "Resetstart")
+        Return Sqlite("Database.mdb", "SELECT Protocollo FROM SistemaTSEsito WHERE ID=" & esito)
     End Function
 
     ' A method of the form, called as its button's handler calls it.

@@ -261,7 +261,7 @@ Partial Public Class SistemaTSGestione
     ''' Resets the progress bar to 0 of 10, then repairs the goods list before reloading it, so the
     ''' reload shows the repaired data.
     ''' </summary>
-    Private Sub Button4_Click(sender As Object, e As EventArgs)
+    Private Sub Button4_Click(sender As Object, e As EventArgs) Handles Button4.Click
 
         ProgressBar1.Minimum = 0
         ' Setting Value to 0 right after Minimum is 0 is always in range, whatever the old Maximum

@@ -108,7 +108,7 @@ Partial Public Class SistemaTSGestione
     End Function
 
     'TESSERA SANITARIA
-    Private Sub Button2_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub Button2_Click(sender As System.Object, e As System.EventArgs) Handles Button2.Click
         If TextBox6.Text = "" Then Exit Sub
 
         If MsgBox("Salvare la Tessera Sanitaria " & TextBox20.Text & " nel documento " & TextBox2.Text & " (" & TextBox3.Text & ")?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
@@ -164,7 +164,7 @@ Partial Public Class SistemaTSGestione
     'FINE - TESSERA SANITARIA
 
     'SALVA NUMERO SCONTRINO
-    Private Sub Button3_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub Button3_Click(sender As System.Object, e As System.EventArgs) Handles Button3.Click
         If TextBox6.Text = "" Then Exit Sub
         If TextBox2.Text = "scontrino" Then
             If MsgBox("Salvare il Numero Scontrino " & TextBox23.Text & " nel documento " & TextBox2.Text & " (" & TextBox3.Text & ")?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
@@ -256,7 +256,7 @@ Partial Public Class SistemaTSGestione
     'FINE SALVA NUMERO SCONTRINO
 
     'Salva Numero Cassa
-    Private Sub Button12_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub Button12_Click(sender As System.Object, e As System.EventArgs) Handles Button12.Click
         If TextBox6.Text = "" Then Exit Sub
         If MsgBox("Salvare il Numero Cassa " & TextBox21.Text & " nel documento " & TextBox2.Text & " (" & TextBox3.Text & ")?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
             SalvaNumeroCassa()
@@ -286,7 +286,7 @@ Partial Public Class SistemaTSGestione
     End Sub
     'FINE SALVA NUMERO CASSA
 
-    Private Sub TextBox2_TextChanged(sender As System.Object, e As System.EventArgs)
+    Private Sub TextBox2_TextChanged(sender As System.Object, e As System.EventArgs) Handles TextBox2.TextChanged
         ' Invoices and fiscal receipts always use till number 1, so the field and its save button
         ' are locked.
         If TextBox2.Text = "Fattura" Or TextBox2.Text = "Ricevuta Fiscale" Then
@@ -299,7 +299,7 @@ Partial Public Class SistemaTSGestione
         End If
     End Sub
 
-    Private Sub Button14_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub Button14_Click(sender As System.Object, e As System.EventArgs) Handles Button14.Click
 
         If TextBox6.Text = "" Then Exit Sub
         ' This shows the first ten characters of the culture-formatted date and time.
@@ -350,7 +350,7 @@ Partial Public Class SistemaTSGestione
         MsgBox("Dati Salvati.", MsgBoxStyle.Information)
     End Sub
 
-    Private Sub ComboBox2_SelectedIndexChanged(sender As System.Object, e As System.EventArgs)
+    Private Sub ComboBox2_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles ComboBox2.SelectedIndexChanged
         'Combobox2 contine le sole iniziali della legenda
         If TextBox2.Text = "Fattura" Or TextBox2.Text = "Ricevuta Fiscale" Then
 

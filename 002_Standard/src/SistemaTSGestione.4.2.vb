@@ -38,7 +38,7 @@ Partial Public Class SistemaTSGestione
 
 
 
-    Private Sub Button5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button5.Click
         MsgBox("Questa funzionalità sarà disponibile dal prossimo aggiornamento (6.1.50)" & vbCrLf & vbCrLf & _
             "Sarà necessario aggiornare il Framework alla verione 4.5" & vbCrLf & vbCrLf & _
              "Se si dispone di Windows XP, non essendo più supportato da Microsoft," & vbCrLf & _
@@ -101,7 +101,7 @@ Partial Public Class SistemaTSGestione
 #Region " Avanzamento Bar "
 
 
-    Private Sub Button7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button7.Click
         MsgBox("Questa funzionalità sarà disponibile dal prossimo aggiornamento (6.1.50)" & vbCrLf & vbCrLf & _
             "Sarà necessario aggiornare il Framework alla verione 4.5" & vbCrLf & vbCrLf & _
              "Se si dispone di Windows XP, non essendo più supportato da Microsoft," & vbCrLf & _

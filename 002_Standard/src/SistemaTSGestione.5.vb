@@ -22,7 +22,7 @@ Partial Public Class SistemaTSGestione
     Friend WithEvents TextBox28 As System.Windows.Forms.TextBox
     Friend WithEvents TextBox35 As System.Windows.Forms.TextBox
 
-    Private Sub Button10_Click(sender As Object, e As EventArgs)
+    Private Sub Button10_Click(sender As Object, e As EventArgs) Handles Button10.Click
         ' Asks before going on when there are unsaved edits, because the export uses what is in
         ' the fields and not what is stored.
         If ModificheNonSalvate() = True AndAlso MsgBox("Alcune modifiche non sono state salvate e andranno perse. Procedere ugualmente?", MsgBoxStyle.YesNo) = MsgBoxResult.No Then
@@ -129,7 +129,7 @@ Partial Public Class SistemaTSGestione
         Me.Cursor = Cursors.Default
     End Sub
 
-    Private Sub Button11_Click(sender As Object, e As EventArgs)
+    Private Sub Button11_Click(sender As Object, e As EventArgs) Handles Button11.Click
         Dim Giorno As String = ""
         Dim Mese As String = ""
 
@@ -189,7 +189,7 @@ Partial Public Class SistemaTSGestione
         TextBox14.Text = TextBox21.Text
     End Sub
 
-    Private Sub Button17_Click(sender As Object, e As EventArgs)
+    Private Sub Button17_Click(sender As Object, e As EventArgs) Handles Button17.Click
         Me.Cursor = Cursors.WaitCursor
         ' "0" in the main form's internet flag means no connection. The PDF request is not
         ' attempted.
@@ -364,7 +364,7 @@ Partial Public Class SistemaTSGestione
         Return bReturn
     End Function
 
-    Private Sub TextBox4_TextChanged(sender As Object, e As EventArgs)
+    Private Sub TextBox4_TextChanged(sender As Object, e As EventArgs) Handles TextBox4.TextChanged
         Select Case TextBox4.Text
             ' "Nessuna" and "Invio" both mean a new submission. Any other text leaves Operazione
             ' as it was.
@@ -381,7 +381,7 @@ Partial Public Class SistemaTSGestione
     ''' and "E" ends up as "NON Accolto". A non-empty code other than "000" that has no W, E or S
     ''' leaves the previous text in place.
     ''' </summary>
-    Private Sub TextBox32_TextChanged(sender As Object, e As EventArgs)
+    Private Sub TextBox32_TextChanged(sender As Object, e As EventArgs) Handles TextBox32.TextChanged
         If TextBox32.Text = "" Then
             TextBox35.Text = ""
         End If
@@ -403,7 +403,7 @@ Partial Public Class SistemaTSGestione
         End If
     End Sub
 
-    Private Sub PictureBox6_Click(sender As Object, e As EventArgs)
+    Private Sub PictureBox6_Click(sender As Object, e As EventArgs) Handles PictureBox6.Click
         Dim Riepilogo As String = "Avviso Importante:" & vbNewLine
         Riepilogo = Riepilogo & "Windows XP non è più supportato da Microsoft e non può essere aggiornato al Framework 4.5" & vbNewLine
         Riepilogo = Riepilogo & "Per questo motivo l'operazione di Invio Dati richiederà un passaggio MANUALE di compressione file." & vbNewLine
@@ -415,7 +415,7 @@ Partial Public Class SistemaTSGestione
         MsgBox(Riepilogo, MsgBoxStyle.Information, "XP non più supportato da Microsoft")
     End Sub
 
-    Private Sub PictureBox3_Click(sender As Object, e As EventArgs)
+    Private Sub PictureBox3_Click(sender As Object, e As EventArgs) Handles PictureBox3.Click
         Dim Riepilogo As String = ""
         Riepilogo = Riepilogo & "Per 'N° Cassa' si intende il numero del dispositivo (registratore di cassa) che emette lo scontrino. (Ultime 3 cifre)" & vbNewLine
         Riepilogo = Riepilogo & vbNewLine
@@ -425,7 +425,7 @@ Partial Public Class SistemaTSGestione
         MsgBox(Riepilogo, MsgBoxStyle.Information)
     End Sub
 
-    Private Sub Button42_Click(sender As Object, e As EventArgs)
+    Private Sub Button42_Click(sender As Object, e As EventArgs) Handles Button42.Click
         If MsgBox("Selezionare le Fatture Elettroniche?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
             StampaElencoFattureElettroniche()
         Else

@@ -240,7 +240,7 @@ Partial Public Class SistemaTSGestione
         Return TotImporto
     End Function
 
-    Private Sub Button18_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button18_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button18.Click
 
         If DataGridView1.RowCount > 0 Then
             EsportaScontriniXLS()
@@ -474,25 +474,25 @@ Partial Public Class SistemaTSGestione
         Return TotImporto
     End Function
 
-    Private Sub DateTimePicker2_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub DateTimePicker2_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DateTimePicker2.ValueChanged
 
         VisualScontrino()
         VisualXML()
 
     End Sub
 
-    Private Sub ComboBox1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub ComboBox1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles ComboBox1.KeyPress
         e.Handled = True
     End Sub
 
-    Private Sub ComboBox1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ComboBox1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox1.SelectedIndexChanged
     End Sub
 
-    Private Sub PictureBox89_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub PictureBox89_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox89.Click
         MsgBox("Ritira, se disponibili, all'interno di una cartella desiderata Tutte le ricevute in PDF con all'interno l'esito dell'operazione." & vbNewLine & "La ricevutà potrebbe non essere disponibile in tempi brevi dall'invio dell'operazione.", MsgBoxStyle.Information)
     End Sub
 
-    Private Sub Button67_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button67_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button67.Click
 
         ProgressBar7.Minimum = 0
         ProgressBar7.Maximum = DataGridView1.RowCount
@@ -598,23 +598,23 @@ Partial Public Class SistemaTSGestione
 
     End Sub
 
-    Private Sub CheckBox1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CheckBox1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox1.CheckedChanged
 
     End Sub
 
-    Private Sub CheckBox2_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CheckBox2_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox2.CheckedChanged
 
     End Sub
 
-    Private Sub CheckBox3_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CheckBox3_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox3.CheckedChanged
 
     End Sub
 
-    Private Sub CheckBox10_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CheckBox10_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox10.CheckedChanged
 
     End Sub
 
-    Private Sub Button43_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button43_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button43.Click
         If MsgBox("Selezionare le Fatture Elettroniche?", MsgBoxStyle.YesNo) = vbYes Then
             StampaElencoXMLFattureElettroniche()
         Else

@@ -279,15 +279,159 @@ Partial Public Class SistemaTSGestione
         DataGridView2.Rows.Clear()
     End Sub
 
+    Private Sub SistemaTSGestione_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        OSVersion = Environment.OSVersion.Version.Major
+        If Not Directory.Exists(Application.StartupPath & "\SistemaTS\") Then
+            Directory.CreateDirectory(Application.StartupPath & "\SistemaTS\")
+        End If
+    End Sub
+
+    Private Sub SistemaTSGestione_Shown(sender As Object, e As EventArgs) Handles MyBase.Shown
+        For Anno As Integer = Date.Today.Year To 2015 Step -1
+            ComboBox1.Items.Add(Anno)
+        Next
+        ComboBox1.SelectedIndex = 0
+        CaricaDatiProprietario()
+        Resetstart()
+    End Sub
+
+    ''' <summary>
+    ''' Lists the documents of the year in ComboBox1, of the types ticked (CheckBox1 receipts,
+    ''' CheckBox2 invoices, CheckBox3 fiscal receipts, CheckBox10 e-invoices), each with its last
+    ''' Sistema TS operation. Columns: 0 N°, 1 document ID, 2 health card, 3 type, 4 number, 5 date
+    ''' (dd/MM/yyyy), 6 receipt number, 7 last operation (Nessuna, Invio, Variazione, Cancellazione,
+    ''' Rimborso), 8 cash register, 9 operation ID, 10 protocol.
+    ''' </summary>
     Private Sub RiempiLista()
+        DataGridView1.Rows.Clear()
+        Dim Anno As Integer = ComboBox1.Text
+        Dim Documenti As New List(Of Object())
+        If objConnection.State = ConnectionState.Closed Then objConnection.Open()
+        Dim comando As New OleDbCommand("SELECT IDLista,max(TesseraSanitaria),max(NumScontrino),min(DataLista),max(NumScontrino),max(NumeroCassa) FROM StoricoListaVendite WHERE DataLista>=? AND DataLista<? GROUP BY IDLista ORDER BY IDLista", objConnection)
+        comando.Parameters.AddWithValue("?", New Date(Anno, 1, 1))
+        comando.Parameters.AddWithValue("?", New Date(Anno + 1, 1, 1))
+        Dim lettore As OleDbDataReader = comando.ExecuteReader
+        Do While CheckBox1.Checked AndAlso lettore.Read
+            Documenti.Add({"Scontrino", lettore(0), lettore(1), lettore(2), CDate(lettore(3)), lettore(4), lettore(5)})
+        Loop
+        lettore.Close()
+        ' Invoices and fiscal receipts: the card is the customer's fiscal code, the receipt number is
+        ' the one saved for them in Table01, the register is always 1.
+        For Each Tipo As String() In {New String() {"Fattura", "Fatture F LEFT JOIN ClienteFattura C ON C.Fattura=F.ID", "CampoA2", "CampoA1"},
+                                      New String() {"Ricevuta Fiscale", "RicevuteFiscali F LEFT JOIN ClienteRicevutaFiscale C ON C.Fattura=F.ID", "CampoA8", "CampoA7"},
+                                      New String() {"Fattura Elettronica", "FattureElettronichePR12 F", "", ""}}
+            If Not {CheckBox2, CheckBox3, CheckBox10}(Array.IndexOf({"Fattura", "Ricevuta Fiscale", "Fattura Elettronica"}, Tipo(0))).Checked Then Continue For
+            comando = New OleDbCommand("SELECT F.ID," & If(Tipo(2) = "", "''", "C.CF") & ",F.Numero,F.Giorno,F.Mese,F.Anno FROM " & Tipo(1) & " WHERE F.Anno=? ORDER BY F.ID", objConnection)
+            comando.Parameters.AddWithValue("?", Anno)
+            lettore = comando.ExecuteReader
+            Do While lettore.Read
+                Dim Scontrino As String = ""
+                If Tipo(2) <> "" Then
+                    Dim cerca As New OleDbCommand("SELECT " & Tipo(2) & " FROM Table01 WHERE " & Tipo(3) & "=?", objConnection)
+                    cerca.Parameters.AddWithValue("?", lettore(0).ToString)
+                    Scontrino = cerca.ExecuteScalar & ""
+                End If
+                Documenti.Add({Tipo(0), lettore(0), lettore(1), lettore(2), New Date(lettore(5), lettore(4), lettore(3)), Scontrino, "1"})
+            Loop
+            lettore.Close()
+        Next
+        For Each Documento As Object() In Documenti
+            Dim Stato As String = "Nessuna"
+            Dim IDOperazione As String = ""
+            Dim Protocollo As String = ""
+            comando = New OleDbCommand("SELECT TipoDiOperazione,ID,IDEsito FROM SistemaTSGestione WHERE TipoDocumento=? AND IDDocumento=? ORDER BY ID DESC", objConnection)
+            comando.Parameters.AddWithValue("?", Documento(0))
+            comando.Parameters.AddWithValue("?", Documento(1))
+            lettore = comando.ExecuteReader
+            If lettore.Read Then
+                Stato = Choose(InStr("IVCR", lettore(0).ToString), "Invio", "Variazione", "Cancellazione", "Rimborso")
+                IDOperazione = lettore(1).ToString
+                Dim esito As New OleDbCommand("SELECT Protocollo FROM SistemaTSEsito WHERE ID=?", objConnection)
+                esito.Parameters.AddWithValue("?", lettore(2))
+                Protocollo = esito.ExecuteScalar & ""
+            End If
+            lettore.Close()
+            DataGridView1.Rows.Add(DataGridView1.RowCount + 1, Documento(1), Documento(2).ToString, Documento(0), Documento(3).ToString, CDate(Documento(4)).ToString("dd/MM/yyyy"), Documento(5).ToString, Stato, Documento(6).ToString, IDOperazione, Protocollo)
+        Next
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
     End Sub
 
+    ''' <summary>
+    ''' Mends the sales saved without the Sistema TS columns (card, receipt number, register, expense
+    ''' type left empty): they get the values the start-up upgrade gives the existing rows.
+    ''' </summary>
     Private Sub FixLista()
+        If objConnection.State = ConnectionState.Closed Then objConnection.Open()
+        For Each Campo As String() In {New String() {"TesseraSanitaria", ""}, New String() {"NumScontrino", ""}, New String() {"NumeroCassa", ""}, New String() {"TipoSpesa", "AD"}}
+            Dim comando As New OleDbCommand("UPDATE StoricoListaVendite SET " & Campo(0) & "=? WHERE " & Campo(0) & " IS NULL", objConnection)
+            comando.Parameters.AddWithValue("?", Campo(1))
+            comando.ExecuteNonQuery()
+        Next
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
     End Sub
 
+    ''' <summary>
+    ''' Loads into the fields the document of the row chosen in DataGridView1 (columns as in
+    ''' RiempiLista), the advance payment of its last operation and the outcome of its sending.
+    ''' </summary>
     Private Sub SelezionaDaLista()
+        PrimaApertura = 0
+        ResetSelezione()
+        Dim Riga As DataGridViewRow = DataGridView1.CurrentRow
+        TextBox6.Text = Riga.Cells(1).Value
+        TextBox20.Text = Riga.Cells(2).Value
+        TextBox2.Text = Riga.Cells(3).Value
+        TextBox3.Text = "N° " & Riga.Cells(4).Value & " Del " & Riga.Cells(5).Value
+        TextBox23.Text = Riga.Cells(6).Value
+        TextBox4.Text = Riga.Cells(7).Value
+        TextBox21.Text = Riga.Cells(8).Value
+        DateTimePicker1.Value = CDate(Riga.Cells(5).Value)
+        DateTimePicker2.Value = DateTimePicker1.Value
+        If objConnection.State = ConnectionState.Closed Then objConnection.Open()
+        Dim comando As New OleDbCommand("SELECT PagAnticipato,DataPagamento FROM SistemaTSGestione WHERE ID=?", objConnection)
+        comando.Parameters.AddWithValue("?", Val(Riga.Cells(9).Value))
+        Dim lettore As OleDbDataReader = comando.ExecuteReader
+        If lettore.Read AndAlso lettore(0).ToString = "SI" Then
+            CheckBox9.Checked = True
+            DateTimePicker2.Value = lettore(1)
+        End If
+        lettore.Close()
+        comando = New OleDbCommand("SELECT * FROM SistemaTSEsito WHERE Protocollo=?", objConnection)
+        comando.Parameters.AddWithValue("?", Riga.Cells(10).Value.ToString)
+        lettore = comando.ExecuteReader
+        If lettore.Read Then
+            TextBox28.Text = lettore(1).ToString
+            TextBox30.Text = lettore(2).ToString
+            TextBox31.Text = lettore(3).ToString
+            TextBox29.Text = lettore(4).ToString
+            TextBox32.Text = If(lettore(7).ToString <> "", lettore(7).ToString, lettore(5).ToString)
+            TextBox33.Text = lettore(8).ToString
+            EsplicitaErrore()
+        End If
+        lettore.Close()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
+        PrimaApertura = 1
+        If TextBox4.Text = "Variazione" Then
+            RiempiListaDettaglioDocumentoVariazione()
+        Else
+            RiempiListaDettaglioDocumento()
+        End If
     End Sub
 
+    ''' <summary>
+    ''' The lines saved with the variation (StoricoListaVenditeVariazione, by the operation ID of the
+    ''' chosen row), in DataGridView2's columns as for a receipt.
+    ''' </summary>
     Private Sub RiempiListaDettaglioDocumentoVariazione()
+        DataGridView2.Rows.Clear()
+        If objConnection.State = ConnectionState.Closed Then objConnection.Open()
+        Dim comando As New OleDbCommand("SELECT * FROM StoricoListaVenditeVariazione WHERE IDOperazione=?", objConnection)
+        comando.Parameters.AddWithValue("?", Val(DataGridView1.CurrentRow.Cells(9).Value))
+        Dim lettore As OleDbDataReader = comando.ExecuteReader
+        Do While lettore.Read
+            DataGridView2.Rows.Add(lettore(0), lettore(3).ToString.PadRight(33), lettore(4), Principale.ControlloDecimali(lettore(5)), lettore(14), lettore(2))
+        Loop
+        lettore.Close()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
     End Sub
 End Class

@@ -20,7 +20,7 @@ Partial Public Class SistemaTSGestione
     'DATI PROPRIETARIO
     Dim CodFiscP As String
     Dim PivaP As String
-    Dim RagSociale As String
+    Dim RagSociale As String = ""
 
 
     Dim Indirizzo As String
@@ -232,7 +232,7 @@ Err_Hand:
     End Function
 
 
-    Private Sub TextBox23_TextChanged(sender As Object, e As EventArgs)
+    Private Sub TextBox23_TextChanged(sender As Object, e As EventArgs) Handles TextBox23.TextChanged
         ' Edits are tracked only while PrimaApertura is 1. Changes made while it holds any other
         ' value never mark the form as modified.
         If PrimaApertura = 1 Then
@@ -248,7 +248,7 @@ Err_Hand:
         VisualXML()
     End Sub
 
-    Private Sub TextBox21_TextChanged(sender As Object, e As EventArgs)
+    Private Sub TextBox21_TextChanged(sender As Object, e As EventArgs) Handles TextBox21.TextChanged
         If PrimaApertura = 1 Then
             VariazioneNumCassa = 1
         End If
@@ -268,20 +268,20 @@ Err_Hand:
         VisualXML()
     End Sub
 
-    Private Sub TextBox20_KeyPress(sender As Object, e As KeyPressEventArgs)
+    Private Sub TextBox20_KeyPress(sender As Object, e As KeyPressEventArgs) Handles TextBox20.KeyPress
         ' The Enter key (character 13) opens the same tessera prompt as Button6.
         If Asc(e.KeyChar) = 13 Then
             InserisciTesseraSanitaria()
         End If
     End Sub
 
-    Private Sub TextBox20_TextChanged(sender As Object, e As EventArgs)
+    Private Sub TextBox20_TextChanged(sender As Object, e As EventArgs) Handles TextBox20.TextChanged
         If PrimaApertura = 1 Then
             VariazioneTesseraSanitaria = 1
         End If
     End Sub
 
-    Private Sub Button6_Click(sender As Object, e As EventArgs)
+    Private Sub Button6_Click(sender As Object, e As EventArgs) Handles Button6.Click
         InserisciTesseraSanitaria()
     End Sub
 
@@ -702,7 +702,7 @@ Err_Hand:
     ''' <summary>
     ''' Shows the meaning of each expense type code. Display only; it changes nothing on the form.
     ''' </summary>
-    Private Sub Button13_Click(sender As Object, e As EventArgs)
+    Private Sub Button13_Click(sender As Object, e As EventArgs) Handles Button13.Click
         'TABELLA DELLE TIPOLOGIE DI SPESA PER DETRAZIONI SISTEMA TS
 
         Dim Avviso As String = ""
@@ -724,26 +724,26 @@ Err_Hand:
         MsgBox(Avviso, MsgBoxStyle.Information, "Tipologie di Spesa per Detrazioni Sistema TS")
     End Sub
 
-    Private Sub DateTimePicker1_ValueChanged(sender As Object, e As EventArgs)
+    Private Sub DateTimePicker1_ValueChanged(sender As Object, e As EventArgs) Handles DateTimePicker1.ValueChanged
         ' A future date only warns. The value is kept and the previews still refresh.
-        If DateTimePicker0.Value > Date.Today Then
+        If DateTimePicker1.Value > Date.Today Then
             MsgBox("Attenzione!!! La data inserita è superiore alla data odierna!!!", MsgBoxStyle.Exclamation)
         End If
         VisualScontrino()
         VisualXML()
     End Sub
 
-    Private Sub NumericUpDown2_MouseClick(sender As Object, e As MouseEventArgs)
+    Private Sub NumericUpDown2_MouseClick(sender As Object, e As MouseEventArgs) Handles NumericUpDown2.MouseClick
         ' Selects as many characters as the string ControlloDecimali returns for the current
         ' value.
         NumericUpDown2.Select(0, Principale.ControlloDecimali(NumericUpDown2.Value).Length)
     End Sub
 
-    Private Sub NumericUpDown1_MouseClick(sender As Object, e As MouseEventArgs)
+    Private Sub NumericUpDown1_MouseClick(sender As Object, e As MouseEventArgs) Handles NumericUpDown1.MouseClick
         NumericUpDown1.Select(0, Principale.ControlloDecimali(NumericUpDown1.Value).Length)
     End Sub
 
-    Private Sub DateTimePicker1_ValueChanged_1(sender As Object, e As EventArgs)
+    Private Sub DateTimePicker1_ValueChanged_1(sender As Object, e As EventArgs) Handles DateTimePicker1.ValueChanged
         If PrimaApertura = 1 Then
             VariazioneData = 1
         End If
@@ -755,7 +755,7 @@ Err_Hand:
         VisualXML()
     End Sub
 
-    Private Sub CheckBox9_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub CheckBox9_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBox9.CheckedChanged
         If CheckBox9.Checked = True Then
             'DATA PAGAMENTO DOCUMENTO
             DateTimePicker2.Visible = True
@@ -778,7 +778,7 @@ Err_Hand:
         VisualXML()
     End Sub
 
-    Private Sub DataGridView1_CellClick(sender As Object, e As DataGridViewCellEventArgs)
+    Private Sub DataGridView1_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles DataGridView1.CellClick
         'AVVISO SE CI SONO DELLE MODIFICHE
         If ModificheNonSalvate() = True Then
             ' Answering No keeps the current record and its unsaved edits. Yes lets
