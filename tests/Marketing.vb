@@ -1,0 +1,107 @@
+Imports System.IO
+Imports System.Text
+Imports MySql.Data.MySqlClient
+Imports NUnit.Framework
+
+' The marketing jobs (mail, SMS, offers, flyers, fidelity cards, rewards, statistics, e-commerce),
+' each started from its menu item in Principale with the administrator logged in, on the Access files
+' and, for the z twins, on MariaDB after the switch made through ServerRemoto's own code.
+<TestFixture>
+Public Class Marketing
+
+    Private Const Server As String = "Data Source=127.0.0.1;Database=contabilita;User=ottica;Password=ottica;"
+
+    ' Anagrafiche > Invio e-mail: the mail settings (Opzioni > e-mail, DatiMail) point at the SMTP
+    ' stand-in; ScriviMailM sends the message and its attachment to every client, in the background.
+    <Test>
+    Public Sub InvioEmailATuttiIClienti()
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Dim posta As String()
+        Try
+            Sqlite("Database.mdb", "INSERT INTO Anagrafica (RagioneSociale,Cognome,Nome,Mail1) VALUES ('','Rossi','Mario','mario@example.org'),('','Bianchi','Anna','anna@example.org')")
+            Premi(principale, "ToolStripMenuItem25")
+            Dim dati As Form = Modulo("DatiMail")
+            Casella(dati, "TextBox1").Text = "negozio@ottica.example"
+            Casella(dati, "TextBox2").Text = "Ottica Prova"
+            Casella(dati, "TextBox3").Text = "127.0.0.1"
+            CType(Casella(dati, "Button1"), Button).PerformClick()
+            posta = InviaMail(principale, "ScriviMailM")
+        Finally
+            Esci(principale)
+        End Try
+        ControllaMail(posta, messaggi)
+        StringAssert.StartsWith("Inviata Mail a Tutti iClienti", Sqlite("Database.mdb", "SELECT Testo FROM Operazioni ORDER BY ID DESC LIMIT 1"))
+    End Sub
+
+    ' The same on MariaDB: zScriviMailM reads the settings and the clients from the remote database.
+    <Test>
+    Public Sub InvioEmailATuttiIClientiSuMySql()
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Dim posta As String()
+        Try
+            PassaAMySql(principale)
+            messaggi.Clear()
+            MySqlEsegui("INSERT INTO DatiMail (ID,Mail,Mittente) VALUES (0,'negozio@ottica.example','Ottica Prova')")
+            MySqlEsegui("INSERT INTO SMTP (ID,SMTP) VALUES (0,'127.0.0.1')")
+            MySqlEsegui("INSERT INTO Anagrafica (RagioneSociale,Cognome,Nome,Mail1) VALUES ('','Rossi','Mario','mario@example.org'),('','Bianchi','Anna','anna@example.org')")
+            posta = InviaMail(principale, "zScriviMailM")
+        Finally
+            Esci(principale)
+        End Try
+        ControllaMail(posta, messaggi)
+        StringAssert.StartsWith("Inviata Mail a Tutti iClienti", MySqlLeggi("SELECT Testo FROM Operazioni ORDER BY ID DESC LIMIT 1"))
+    End Sub
+
+    ' The mail form opened from Anagrafiche > Invio e-mail, filled and sent to all clients with an
+    ' attachment; the messages that the SMTP stand-in stored.
+    Private Function InviaMail(ByVal principale As Form, ByVal nome As String) As String()
+        Dim cartella As String = Path.Combine(Application.StartupPath, "PostaM")
+        If Directory.Exists(cartella) Then Directory.Delete(cartella, True)
+        Dim allegato As String = Path.Combine(Application.StartupPath, "Listino.txt")
+        File.WriteAllText(allegato, "Listino autunno")
+        Dim smtp As Process = Process.Start(New ProcessStartInfo("mono", """" & Path.Combine(Application.StartupPath, "Smtp.exe") & """ 25 """ & cartella & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Try
+            smtp.StandardOutput.ReadLine() ' listening
+            Premi(principale, "InviaEmailToolStripMenuItem")
+            Dim mail As Form = Modulo(nome)
+            Assert.AreEqual("negozio@ottica.example", Casella(mail, "TextBox2").Text)
+            CType(Casella(mail, "CheckBox2"), CheckBox).Checked = True
+            Casella(mail, "TextBox6").Text = "Saldi"
+            Casella(mail, "TextBox3").Text = "Sconti del 20% su tutte le montature."
+            Casella(mail, "TextBox7").Text = allegato
+            CType(Casella(mail, "Button1"), Button).PerformClick()
+            AttendiLavoro(Casella(mail, "BackgroundWorker1"), 600)
+            Return Directory.GetFiles(cartella, "*.eml")
+        Finally
+            smtp.Kill()
+        End Try
+    End Function
+
+    Private Shared Sub ControllaMail(ByVal posta As String(), ByVal messaggi As List(Of String))
+        Assert.AreEqual(2, posta.Length, String.Join(" / ", messaggi))
+        Dim testi As String() = posta.Select(Function(f) File.ReadAllText(f)).ToArray()
+        Assert.AreEqual({"To: anna@example.org", "To: mario@example.org"}, testi.Select(Function(t) t.Split({vbCrLf}, StringSplitOptions.None).First(Function(r) r.StartsWith("To: "))).OrderBy(Function(r) r).ToArray())
+        For Each testo As String In testi
+            StringAssert.Contains("Subject: Saldi", testo)
+            StringAssert.Contains("name=Listino.txt", testo)
+        Next
+        CollectionAssert.Contains(messaggi, "Inviate Correttamente tutte le 2 e-mail.")
+    End Sub
+
+    Private Shared Sub MySqlEsegui(ByVal sql As String)
+        Using cn As New MySqlConnection(Server)
+            cn.Open()
+            Call New MySqlCommand(sql, cn).ExecuteNonQuery()
+        End Using
+    End Sub
+
+    Private Shared Function MySqlLeggi(ByVal sql As String) As String
+        Using cn As New MySqlConnection(Server)
+            cn.Open()
+            Return Convert.ToString(New MySqlCommand(sql, cn).ExecuteScalar())
+        End Using
+    End Function
+
+End Class
