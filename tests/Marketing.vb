@@ -54,6 +54,38 @@ Public Class Marketing
         StringAssert.StartsWith("Inviata Mail a Tutti iClienti", MySqlLeggi("SELECT Testo FROM Operazioni ORDER BY ID DESC LIMIT 1"))
     End Sub
 
+    ' Anagrafiche > Invio SMS: the program starts the SMS program beside it (Sms_Pub.exe, its stand-in),
+    ' which lists the clients; the text written in its window goes to each client with a mobile number.
+    ' The SMS module stays locked here (ModuloSMS finds no unlock row): the test begins behind that
+    ' check, with TextBoxSMS at "1" as ModuloSMS leaves it for an unlocked module.
+    <Test>
+    Public Sub InvioSMSAiClienti()
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Try
+            Sqlite("Dati_SMS.mdb", "DROP TABLE IF EXISTS Inviati")
+            Sqlite("Database.mdb", "INSERT INTO Anagrafica (RagioneSociale,Cognome,Nome,Cell1) VALUES ('','Rossi','Mario','3331112222'),('','Bianchi','Anna','3334445555'),('','Verdi','Luca','')")
+            Casella(principale, "TextBoxSMS").Text = "1"
+            Premi(principale, "SMSToolStripMenuItem")
+            ' The SMS program's window, written in and sent (Invia is its default button), as a user does.
+            Xdotool("search --sync --name ""^Invio SMS$"" windowfocus --sync type --delay 20 ""Occhiali pronti""")
+            Xdotool("key Return")
+            Attendi(Function() Sqlite("Dati_SMS.mdb", "SELECT count(*) FROM sqlite_master WHERE name='Inviati'") = "1")
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual("Rossi Mario|3331112222|Occhiali pronti" & vbLf & "Bianchi Anna|3334445555|Occhiali pronti", Sqlite("Dati_SMS.mdb", "SELECT Nome,Numero,Testo FROM Inviati ORDER BY ID"))
+        Assert.AreEqual(Path.Combine(Application.StartupPath, "Database.mdb"), Sqlite("Database.mdb", "SELECT Percorso FROM SMS WHERE ID=0").Replace("\", "/"))
+    End Sub
+
+    ' xdotool (X11 input, as a user gives it) run on the display of the tests, to its end.
+    Private Shared Sub Xdotool(ByVal argomenti As String)
+        Using p As Process = Process.Start(New ProcessStartInfo("xdotool", argomenti) With {.UseShellExecute = False})
+            Assert.IsTrue(p.WaitForExit(60000), "xdotool " & argomenti)
+            Assert.AreEqual(0, p.ExitCode, "xdotool " & argomenti)
+        End Using
+    End Sub
+
     ' The mail form opened from Anagrafiche > Invio e-mail, filled and sent to all clients with an
     ' attachment; the messages that the SMTP stand-in stored.
     Private Function InviaMail(ByVal principale As Form, ByVal nome As String) As String()

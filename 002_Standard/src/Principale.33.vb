@@ -507,4 +507,28 @@ Partial Public Class Principale
             AToolStripMenuItem2.Image = ArcImg.PictureBox17.Image
         End If
     End Sub
+
+    Private Sub SMSToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles SMSToolStripMenuItem.Click
+        Audio("Click")
+        ' TextBoxSMS is "1" only when ModuloSMS found the SMS module unlocked.
+        If TextBoxSMS.Text = "1" Then
+            TabSMS()
+            If ControllaFileSMS() = True Then
+                Shell(Application.StartupPath & "/Sms_Pub.exe", AppWinStyle.NormalFocus)
+            Else
+                TextBoxSMS.Text = "0"
+            End If
+        Else
+            MsgBox("Funzione disponibile solo con l'acquisto del modulo ""SMS"".", MsgBoxStyle.Information)
+        End If
+    End Sub
+
+    Private Sub TextBoxSMS_TextChanged(sender As System.Object, e As System.EventArgs) Handles TextBoxSMS.TextChanged
+        ' "Il menu SMS sarà inattivo": the files of the SMS module are missing or the module is locked.
+        If TextBoxSMS.Text = "0" Then
+            SMSToolStripMenuItem.Enabled = False
+        Else
+            SMSToolStripMenuItem.Enabled = True
+        End If
+    End Sub
 End Class
