@@ -78,6 +78,21 @@ Public Class Marketing
         Assert.AreEqual(Path.Combine(Application.StartupPath, "Database.mdb"), Sqlite("Database.mdb", "SELECT Percorso FROM SMS WHERE ID=0").Replace("\", "/"))
     End Sub
 
+    ' Acquisisci Nuovi Clienti opens the marketing page only when the maker's site answers; it can't be
+    ' had here, so the program says what the function needs.
+    <Test>
+    Public Sub AcquisisciNuoviClientiChiedeInternet()
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Try
+            Premi(principale, "TrovaNuoviClientiToolStripMenuItem")
+            Attendi(Function() messaggi.Count > 0)
+            Assert.AreEqual("Questa funzione è disponibile solamente se si dispone di un collegamento ad internet!", messaggi(0))
+        Finally
+            Esci(principale)
+        End Try
+    End Sub
+
     ' xdotool (X11 input, as a user gives it) run on the display of the tests, to its end.
     Private Shared Sub Xdotool(ByVal argomenti As String)
         Using p As Process = Process.Start(New ProcessStartInfo("xdotool", argomenti) With {.UseShellExecute = False})
