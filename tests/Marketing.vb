@@ -93,6 +93,61 @@ Public Class Marketing
         End Try
     End Sub
 
+    ' Merce > Volantini Promozionali > Gestione Offerte: two goods found by their description, an offer
+    ' prepared from each and saved, then the first reloaded from the list and its price modified.
+    <Test>
+    Public Sub GestioneOfferteSalvaEModifica()
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Try
+            Sqlite("Database.mdb", "INSERT INTO Merce (CODBAR,Campo1) VALUES ('8001','Montatura Rossa'),('8002','Montatura Blu')")
+            Offerte(principale, "GestioneOfferte")
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual("10001|Montatura Rossa|8001|39.9" & vbLf & "10002|Montatura Blu|8002|59.0", Sqlite("Database.mdb", "SELECT CodiceOfferta,Titolo,Codice1,prezz1 FROM OfferteVolantini ORDER BY ID"))
+        Assert.AreEqual({"Offerta Salvata", "Offerta Salvata", "Offerta Modificata"}, messaggi.Take(3).ToArray())
+    End Sub
+
+    ' The same on MariaDB with zGestioneOfferte.
+    <Test>
+    Public Sub GestioneOfferteSalvaEModificaSuMySql()
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Try
+            PassaAMySql(principale)
+            messaggi.Clear()
+            MySqlEsegui("INSERT INTO Merce (CODBAR,Campo1) VALUES ('8001','Montatura Rossa'),('8002','Montatura Blu')")
+            Offerte(principale, "zGestioneOfferte")
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual("10001|Montatura Rossa|8001|39.9;10002|Montatura Blu|8002|59", MySqlLeggi("SELECT GROUP_CONCAT(CONCAT_WS('|',CodiceOfferta,Titolo,Codice1,prezz1) ORDER BY ID SEPARATOR ';') FROM OfferteVolantini"))
+        Assert.AreEqual({"Offerta Salvata", "Offerta Salvata", "Offerta Modificata"}, messaggi.Take(3).ToArray())
+    End Sub
+
+    Private Shared Sub Offerte(ByVal principale As Form, ByVal nome As String)
+        Premi(principale, "GestioneOfferteToolStripMenuItem")
+        Dim offerte As Form = Modulo(nome)
+        Casella(offerte, "TextBox1").Text = "Montatura"
+        CType(Casella(offerte, "Button4"), Button).PerformClick()
+        Dim merce As DataGridView = Casella(offerte, "DataGridView1")
+        Assert.AreEqual(2, merce.Rows.Count)
+        For Each prezzo As String() In {New String() {"0", "49,90"}, New String() {"1", "59,00"}}
+            merce.CurrentCell = merce.Rows(CInt(prezzo(0))).Cells(2)
+            CType(Casella(offerte, "Button2"), Button).PerformClick()
+            Casella(offerte, "TextBox19").Text = prezzo(1)
+            CType(Casella(offerte, "Button7"), Button).PerformClick()
+        Next
+        Dim lista As DataGridView = Casella(offerte, "DataGridView2")
+        Assert.AreEqual(2, lista.Rows.Count)
+        lista.CurrentCell = lista.Rows(0).Cells(1)
+        offerte.GetType().GetMethod("DataGridView2_CellDoubleClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(offerte, {lista, New DataGridViewCellEventArgs(1, 0)})
+        Assert.AreEqual("Montatura Rossa", Casella(offerte, "TextBox6").Text)
+        Casella(offerte, "TextBox19").Text = "39,90"
+        CType(Casella(offerte, "Button15"), Button).PerformClick()
+    End Sub
+
     ' xdotool (X11 input, as a user gives it) run on the display of the tests, to its end.
     Private Shared Sub Xdotool(ByVal argomenti As String)
         Using p As Process = Process.Start(New ProcessStartInfo("xdotool", argomenti) With {.UseShellExecute = False})
