@@ -148,6 +148,81 @@ Public Class Marketing
         CType(Casella(offerte, "Button15"), Button).PerformClick()
     End Sub
 
+    ' Merce > Volantini Promozionali > Gestione Volantini: two offers found and put in a flyer with a
+    ' blank box, the flyer saved, then picked in the print list and printed in the first layout
+    ' (three boxes a page), which becomes a PDF through cups-pdf.
+    <Test>
+    Public Sub NuovoVolantinoSalvaEStampa()
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Dim pdf As String()
+        Try
+            Sqlite("Database.mdb", "INSERT INTO OfferteVolantini (CodiceOfferta,Titolo,Titolo1,Codice1,prezz1,Titolo2,Codice2,prezz2,Titolo3,Codice3,prezz3,imgO,noteO) VALUES " &
+                   "('10001','Montatura Rossa','Montatura Rossa','8001',49.9,'','',0,'','',0,'',''),('10002','Lenti a contatto','Lenti a contatto','8002',19.5,'','',0,'','',0,'','')")
+            Sqlite("Database.mdb", "INSERT INTO DatiFatture (ID,Nome) VALUES (0,'Ottica Prova')") ' the shop's name heads the print
+            Premi(principale, "NuovoVolantinoToolStripMenuItem")
+            Dim volantino As Form = Modulo("NuovoVolantino")
+            CType(Casella(volantino, "Button4"), Button).PerformClick()
+            Dim offerte As DataGridView = Casella(volantino, "DataGridView1")
+            Assert.AreEqual(2, offerte.Rows.Count)
+            For i As Integer = 0 To 1
+                offerte.CurrentCell = offerte.Rows(i).Cells(1)
+                CType(Casella(volantino, "Button2"), Button).PerformClick()
+            Next
+            CType(Casella(volantino, "Button23"), Button).PerformClick() ' blank box
+            Casella(volantino, "TextBox3").Text = "Autunno"
+            Casella(volantino, "TextBox4").Text = "AUT1"
+            Casella(volantino, "TextBox14").Text = "Offerte d'autunno"
+            CType(Casella(volantino, "DateTimePicker2"), DateTimePicker).Value = New Date(2030, 11, 30)
+            CType(Casella(volantino, "Button1"), Button).PerformClick()
+            Assert.AreEqual("10001|Autunno|AUT1|Offerte d'autunno", Sqlite("Database.mdb", "SELECT Protocollo,nome,codice,Titolo FROM VolantiniTot"))
+            Assert.AreEqual("10001|Montatura Rossa|49.9" & vbLf & "10002|Lenti a contatto|19.5" & vbLf & "VUOTO||0.0", Sqlite("Database.mdb", "SELECT CodiceOfferta,Titolo,prezz1 FROM ContenutoVolantini WHERE Protocollo='10001' ORDER BY ID"))
+
+            Dim elenco As DataGridView = Casella(volantino, "DataGridView8")
+            elenco.CurrentCell = elenco.Rows(0).Cells(1)
+            volantino.GetType().GetMethod("DataGridView8_CellDoubleClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(volantino, {elenco, New DataGridViewCellEventArgs(1, 0)})
+            Assert.AreEqual(3, CType(Casella(volantino, "DataGridView7"), DataGridView).Rows.Count)
+            Chiama(volantino, "PictureBox2_Click") ' the first layout
+            pdf = StampaPdf(Sub() CType(Casella(volantino, "Button10"), Button).PerformClick())
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual(1, pdf.Length, String.Join(" / ", messaggi))
+        Assert.AreEqual("Volantino Salvato", messaggi(0))
+    End Sub
+
+    ' What stampa prints through the print preview (its Stampa pressed, as a user does) on the
+    ' cups-pdf printer: the PDF files it becomes.
+    Private Shared Function StampaPdf(ByVal stampa As Action) As String()
+        Dim cartella As String = Path.Combine(Application.StartupPath, "StampeMarketing")
+        If Directory.Exists(cartella) Then Directory.Delete(cartella, True)
+        EseguiStub("print", "setup", """" & cartella & """")
+        Dim timer As New System.Windows.Forms.Timer With {.Interval = 100}
+        AddHandler timer.Tick, Sub()
+                                   For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                                       If f.GetType().Name = "PrintPreviewDialog" AndAlso f.Visible Then
+                                           Dim pulsanti As ToolStripItemCollection = f.Controls.OfType(Of ToolStrip)().Single().Items
+                                           pulsanti("Stampa").PerformClick()
+                                           pulsanti("Chiudi").PerformClick()
+                                       End If
+                                   Next
+                               End Sub
+        timer.Start()
+        Try
+            stampa()
+        Finally
+            timer.Stop()
+        End Try
+        Dim pdf As String() = {}
+        For i As Integer = 1 To 300
+            pdf = Directory.GetFiles(cartella, "*.pdf", SearchOption.AllDirectories)
+            If pdf.Length > 0 Then Exit For
+            Threading.Thread.Sleep(200)
+        Next
+        Threading.Thread.Sleep(500)
+        Return pdf
+    End Function
+
     ' xdotool (X11 input, as a user gives it) run on the display of the tests, to its end.
     Private Shared Sub Xdotool(ByVal argomenti As String)
         Using p As Process = Process.Start(New ProcessStartInfo("xdotool", argomenti) With {.UseShellExecute = False})

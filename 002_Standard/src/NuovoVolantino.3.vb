@@ -383,7 +383,7 @@ Partial Public Class NuovoVolantino
 
     End Sub
 
-    Private Sub Button7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button7.Click
 
     End Sub
 
@@ -551,6 +551,35 @@ Partial Public Class NuovoVolantino
     End Sub
 
 
+    ''' <summary>
+    ''' The flyer picked in the print list (DataGridView8) goes into DataGridView7, the rows that the
+    ''' four print layouts read, in the layout of DataGridView5 (RiempiCampi); its validity date heads
+    ''' the print.
+    ''' </summary>
     Private Sub RiempiVolantiniStorico()
+        DataGridView7.Rows.Clear()
+        If DataGridView8.CurrentRow Is Nothing Then Exit Sub
+        If objConnection.State = ConnectionState.Closed Then objConnection.Open()
+        Dim Cmd As New OleDbCommand("SELECT Validità FROM VolantiniTot WHERE ID=?", objConnection)
+        Cmd.Parameters.AddWithValue("@ID", CInt(DataGridView8.Item(0, DataGridView8.CurrentRow.Index).Value))
+        DateTimePicker9.Value = Cmd.ExecuteScalar()
+        Cmd = New OleDbCommand("SELECT * FROM ContenutoVolantini WHERE Protocollo=? ORDER BY ID", objConnection)
+        Cmd.Parameters.AddWithValue("@Protocollo", DataGridView8.Item(2, DataGridView8.CurrentRow.Index).Value.ToString)
+        Dim Reader As OleDbDataReader = Cmd.ExecuteReader
+        ' Table column of each grid column, as RiempiCampi reads them; column 1 is the position.
+        Dim Colonne() As Integer = {0, 0, 1, 2, 2, 3, 4, 5, 6, 7, 8, 14, 13, 12, 11, 10, 9, 20, 19, 18, 17, 16, 15, 21}
+        While Reader.Read()
+            Dim Riga As Integer = DataGridView7.Rows.Add()
+            For c As Integer = 0 To 23
+                DataGridView7.Item(c, Riga).Value = Reader(Colonne(c)).ToString
+            Next
+            DataGridView7.Item(1, Riga).Value = Riga + 1
+        End While
+        Reader.Close()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
+    End Sub
+
+    Private Sub DataGridView8_CellDoubleClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView8.CellDoubleClick
+        RiempiVolantiniStorico()
     End Sub
 End Class

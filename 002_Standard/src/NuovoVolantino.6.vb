@@ -334,6 +334,53 @@ Partial Public Class NuovoVolantino
         RadioButton9.Checked = True
     End Sub
 
+    ' Each layout's picture selects its layout, as PictureBox9 does.
+    Private Sub PictureBox2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox2.Click
+        RadioButton1.Checked = True
+    End Sub
+
+    Private Sub PictureBox3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox3.Click
+        RadioButton2.Checked = True
+    End Sub
+
+    Private Sub PictureBox4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox4.Click
+        RadioButton3.Checked = True
+    End Sub
+
+    Private Sub PictureBox5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox5.Click
+        RadioButton4.Checked = True
+    End Sub
+
+    Private Sub PictureBox6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox6.Click
+        RadioButton5.Checked = True
+    End Sub
+
+    Private Sub PictureBox7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox7.Click
+        RadioButton6.Checked = True
+    End Sub
+
+    Private Sub PictureBox8_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox8.Click
+        RadioButton7.Checked = True
+    End Sub
+
+    Private Sub Button22_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button22.Click
+        MailLOC()
+    End Sub
+
+    ' Moves the selected row of the flyer being modified down one place, as Button17 moves it up.
+    Private Sub Button16_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button16.Click
+        If DataGridView5.CurrentRow Is Nothing OrElse DataGridView5.CurrentRow.Index = DataGridView5.Rows.Count - 1 Then Exit Sub
+        Dim Riga As Integer = DataGridView5.CurrentRow.Index
+        For c As Integer = 0 To 24
+            Dim Valore As Object = DataGridView5.Item(c, Riga).Value
+            DataGridView5.Item(c, Riga).Value = DataGridView5.Item(c, Riga + 1).Value
+            DataGridView5.Item(c, Riga + 1).Value = Valore
+        Next
+        DataGridView5.Item(1, Riga).Value = Riga + 1
+        DataGridView5.Item(1, Riga + 1).Value = Riga + 2
+        DataGridView5.CurrentCell = DataGridView5.Item(0, Riga + 1)
+    End Sub
+
     Private Sub DataGridView2_CellContentClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView2.CellContentClick
 
     End Sub
