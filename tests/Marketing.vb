@@ -191,6 +191,35 @@ Public Class Marketing
         Assert.AreEqual("Volantino Salvato", messaggi(0))
     End Sub
 
+    ' Merce > Marketing && Statistiche: the suppliers' situation over a period, from the loads and
+    ' unloads of their goods, valued at the goods' purchase and sale prices.
+    <Test>
+    Public Sub MarketingSituazioneFornitori()
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Dim fornitori As String()
+        Dim totali As String
+        Try
+            Sqlite("Database.mdb", "INSERT INTO Fornitori (ID,RagioneSociale) VALUES (1,'Lenti Srl'),(2,'Montature Spa');" &
+                   "INSERT INTO Merce (ID,Campo1,FornitoreID) VALUES (1,'Lente',1),(2,'Montatura',2);" &
+                   "INSERT INTO Materiale (Merce,PrezzoV,PrezzoA) VALUES (1,30,10),(2,100,40);" &
+                   "INSERT INTO Movimenti (Merce,Data,Tipologia,Quantita) VALUES (1,date('now'),'CARICO',5),(2,date('now'),'CARICO',2),(1,date('now'),'SCARICO',3)")
+            Premi(principale, "StatisticheVenditeToolStripMenuItem")
+            Dim marketing As Form = Modulo("Marketing")
+            CType(Casella(marketing, "CheckBox3"), CheckBox).Checked = True ' loads
+            CType(Casella(marketing, "CheckBox2"), CheckBox).Checked = True ' unloads
+            CType(Casella(marketing, "DateTimePicker4"), DateTimePicker).Value = Date.Today.AddDays(-7)
+            CType(Casella(marketing, "DateTimePicker3"), DateTimePicker).Value = Date.Today
+            CType(Casella(marketing, "Button4"), Button).PerformClick()
+            fornitori = CType(Casella(marketing, "DataGridView6"), DataGridView).Rows.Cast(Of DataGridViewRow).Select(Function(r) String.Join("|", {1, 2, 3, 4, 5, 6}.Select(Function(c) r.Cells(c).Value))).ToArray()
+            totali = String.Join("|", {"TextBox12", "TextBox11", "TextBox10"}.Select(Function(n) Casella(marketing, n).Text))
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual({"Lenti Srl|5|50|3|90|2", "Montature Spa|2|80|0|0,00|2"}, fornitori, String.Join(" / ", messaggi))
+        Assert.AreEqual("130|90|-40", totali)
+    End Sub
+
     ' What stampa prints through the print preview (its Stampa pressed, as a user does) on the
     ' cups-pdf printer: the PDF files it becomes.
     Private Shared Function StampaPdf(ByVal stampa As Action) As String()

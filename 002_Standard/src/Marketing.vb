@@ -219,13 +219,13 @@ Partial Public Class Marketing
     End Sub
 
 
-    Private Sub ComboBox2_KeyPress(sender As Object, e As KeyPressEventArgs)
+    Private Sub ComboBox2_KeyPress(sender As Object, e As KeyPressEventArgs) Handles ComboBox2.KeyPress
         ' Swallowing every key means ComboBox2.Text can only come from picking a list item or stay
         ' empty.
         e.Handled = True
     End Sub
 
-    Private Sub ComboBox2_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub ComboBox2_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboBox2.SelectedIndexChanged
         SituazioneMerce5()
     End Sub
 
@@ -340,6 +340,7 @@ Partial Public Class Marketing
             If NumeroMagazzini > 1 Then
 
 
+                ReDim NomeMagazzino(NumeroMagazzini)
                 StringaSQL = "SELECT CampoN2 FROM (SELECT Distinct CampoN2 FROM Table20)"
 
                 Dim Comm As OleDbCommand
