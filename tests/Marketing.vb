@@ -220,6 +220,22 @@ Public Class Marketing
         Assert.AreEqual("130|90|-40", totali)
     End Sub
 
+    ' Regali > Promozione Bonus shows the card number the rewards programme gives this machine: the
+    ' digits of its volume serial.
+    <Test>
+    Public Sub PromozioneBonusMostraIlNumeroDiTessera()
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Try
+            Premi(principale, "PromozioneBonusToolStripMenuItem")
+            Dim bonus As Form = Modulo("PromozioneBonus")
+            StringAssert.IsMatch("^Numero di Tessera : A? ?([0-9] )+$", Casella(bonus, "Label1").Text)
+            Assert.AreNotEqual("Numero di Tessera : 0 ", Casella(bonus, "Label1").Text)
+        Finally
+            Esci(principale)
+        End Try
+    End Sub
+
     ' What stampa prints through the print preview (its Stampa pressed, as a user does) on the
     ' cups-pdf printer: the PDF files it becomes.
     Private Shared Function StampaPdf(ByVal stampa As Action) As String()
