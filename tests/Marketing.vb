@@ -220,6 +220,30 @@ Public Class Marketing
         Assert.AreEqual("130|90|-40", totali)
     End Sub
 
+    ' Anagrafiche > Tessere Fidelity > Gestione Tessere: the second client's card picked, its GOLD
+    ' product points discharged (SCARICA), confirmed; the other card keeps its points.
+    <Test>
+    Public Sub GestioneTessereScaricaIPuntiDiUnaTessera()
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Try
+            Sqlite("Database.mdb", "INSERT INTO Anagrafica (ID,RagioneSociale,Cognome,Nome) VALUES (1,'','Rossi','Mario'),(2,'','Bianchi','Anna');" &
+                   "INSERT INTO TessereFidelity (Codice,IDCliente,DataIN,PuntiA1,PuntiA4) VALUES ('F001','1','2024-01-15',120,10),('F002','2','2024-02-01',80,5)")
+            Premi(principale, "GestioneCardToolStripMenuItem")
+            Dim tessere As Form = Modulo("TessereFidelity")
+            CType(Casella(tessere, "ComboBox4"), ComboBox).SelectedIndex = 1
+            Assert.AreEqual("80", Casella(tessere, "TextBox2").Text)
+            CType(Casella(tessere, "ComboBox1"), ComboBox).SelectedItem = "PRODOTTI"
+            CType(Casella(tessere, "ComboBox2"), ComboBox).SelectedItem = "GOLD"
+            CType(Casella(tessere, "ComboBox3"), ComboBox).SelectedItem = "SCARICA"
+            CType(Casella(tessere, "Button1"), Button).PerformClick()
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual("F001|120|10" & vbLf & "F002|0|5", Sqlite("Database.mdb", "SELECT Codice,PuntiA1,PuntiA4 FROM TessereFidelity ORDER BY Codice"), String.Join(" / ", messaggi))
+        Assert.AreEqual("SCARICARE LA TESSERA F002 dei punti GOLD riferiti a PRODOTTI?", messaggi(0))
+    End Sub
+
     ' Regali > Promozione Bonus shows the card number the rewards programme gives this machine: the
     ' digits of its volume serial.
     <Test>
