@@ -66,6 +66,313 @@ Public Class Clienti
         Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
     End Sub
 
+    <Test>
+    Public Sub AnagraficaClientiStampaLeEtichetteEdEsportaIContatti()
+        Dim cartella As String = Path.Combine(Application.StartupPath, "Contatti")
+        If Directory.Exists(cartella) Then Directory.Delete(cartella, True)
+        Directory.CreateDirectory(cartella)
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Accedi(messaggi)
+        Dim pdf As String()
+        Try
+            Sqlite("Database.mdb", "INSERT INTO Anagrafica (RagioneSociale,Cognome,Nome,DataNascita,DomCitta,DomVia,DomN,DomCap,DomProvincia,Tel2,Cell1) VALUES " &
+                   "('','Rossi','Maria','1970-05-01 00:00:00','Firenze','Via Roma','3','50100','FI','055123','333123'),('Ottica Sole','','','1990-01-01 00:00:00','Prato','Via Po','1','59100','PO','','')")
+            Premi(principale, "ClientiToolStripMenuItem1")
+            Dim registro As Form = Modulo("AnagraficaClienti")
+            Attendi(Function() registro.Visible)
+            Assert.AreEqual(2, CType(Casella(registro, "DataGridView1"), DataGridView).RowCount)
+            pdf = StampaInPDF(Sub() Premi(registro, "Button21"))
+            CType(Casella(registro, "FolderBrowserDialog2"), FolderBrowserDialog).SelectedPath = cartella
+            ConDialoghi(Sub() Premi(registro, "Button22"))
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual("%PDF", Text.Encoding.ASCII.GetString(File.ReadAllBytes(pdf(0)), 0, 4))
+        Dim contatti As String = Directory.GetFiles(cartella, "Rubrica_*.xls").Single()
+        Assert.AreEqual({"Nome" & vbTab & "Cognome" & vbTab & "Cellulare" & vbTab & "Sesso" & vbTab & "Indirizzo" & vbTab & "Citta" & vbTab & "Provincia" & vbTab & "DataNascita" & vbTab & "Telefono" & vbTab & "Email" & vbTab & "Note" & vbTab & "SMSCompleanno",
+                         vbTab & vbTab & vbTab & vbTab & "Via Po" & vbTab & "Prato" & vbTab & "PO" & vbTab & vbTab & vbTab & vbTab & "Via Po, 1" & vbTab,
+                         "Maria" & vbTab & "Rossi" & vbTab & "333123" & vbTab & vbTab & "Via Roma" & vbTab & "Firenze" & vbTab & "FI" & vbTab & vbTab & "055123" & vbTab & vbTab & "Via Roma, 3" & vbTab},
+                        File.ReadAllLines(contatti).Take(3).ToArray())
+    End Sub
+
+    <Test>
+    Public Sub SchedaClienteSalvaDatiVisiteLACSoluzioniEOcchiali()
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Accedi(messaggi)
+        Try
+            Sqlite("Database.mdb", "INSERT INTO Anagrafica (RagioneSociale,Cognome,Nome,DataNascita,DomCitta,Tel2) VALUES ('','Rossi','Maria','1970-05-01 00:00:00','Firenze','055123')")
+            Dim scheda As Form = ApriScheda(principale)
+            ' Client data: SALVA writes them and gives the client a fidelity card.
+            Scrivi(scheda, "TextBox6", "333444555")
+            Premi(scheda, "Button2")
+            ' A new visit: far sphere of both eyes, near addition, a note; saved, modified, deleted.
+            Premi(scheda, "Button11")
+            Dim destro As DataGridView = Casella(scheda, "DataGridView1")
+            destro.Item(0, 0).Value = "-1,25"
+            CType(Casella(scheda, "DataGridView2"), DataGridView).Item(0, 0).Value = "-1,50"
+            Scrivi(scheda, "TextBox10", "Prima visita", "TextBox79", "Dott. Bianchi")
+            Premi(scheda, "Button3")
+            Assert.AreEqual("-1,25|-1,50|Prima visita|Dott. Bianchi|T", Sqlite("Database.mdb", "SELECT SferaDL,SferaSL,Note1,Dottore,Sistema FROM Visite"))
+            Assert.AreEqual("1", Sqlite("Database.mdb", "SELECT count(*) FROM Scadenzario WHERE VISITA=(SELECT ID FROM Visite)"))
+            Scrivi(scheda, "TextBox10", "Controllo")
+            Premi(scheda, "Button1")
+            Assert.AreEqual("Controllo", Sqlite("Database.mdb", "SELECT Note1 FROM Visite"))
+            Premi(scheda, "Button18")
+            Assert.AreEqual("0", Sqlite("Database.mdb", "SELECT count(*) FROM Visite"))
+            ' Contact lenses: a new card, the right lens copied to the left, saved.
+            Premi(scheda, "Button7")
+            Scrivi(scheda, "TextBox72", "Lentix", "TextBox71", "Mensile", "TextBox69", "-2,00")
+            Premi(scheda, "Button30")
+            Premi(scheda, "Button32")
+            Assert.AreEqual("Lentix|Mensile|-2,00|Lentix|Mensile|-2,00", Sqlite("Database.mdb", "SELECT ProduttoreD,ModelloD,SperaD,ProduttoreS,ModelloS,SperaS FROM LentineScheda"))
+            ' A solution for the lenses.
+            CType(Casella(scheda, "ComboBox16"), ComboBox).SelectedItem = "SOLUZIONE DISINFETTANTE"
+            Scrivi(scheda, "TextBox74", "Perossido", "TextBox75", "Flacone")
+            Premi(scheda, "Button39")
+            Assert.AreEqual("SOLUZIONE DISINFETTANTE|Perossido|Flacone", Sqlite("Database.mdb", "SELECT CODICE,CampoA2,CampoA3 FROM Table09 WHERE CampoA1=(SELECT ID FROM Anagrafica)"))
+            ' Glasses with their frame, and a right lens.
+            Premi(scheda, "Button12")
+            Scrivi(scheda, "TextBox11", "Ottica Sole", "TextBox12", "Classic", "TextBox13", "M12", "TextBox20", "Da vista")
+            Premi(scheda, "Button13")
+            Premi(scheda, "Button15")
+            Scrivi(scheda, "TextBox21", "Progressiva")
+            Premi(scheda, "Button17")
+            Assert.AreEqual("Classic|M12|Ottica Sole|Da vista|Progressiva", Sqlite("Database.mdb", "SELECT Linea,Modello,Fornitore,o.Note1,l.Note1 FROM Occhiali o JOIN Montature m ON o.Montatura=m.ID JOIN LentiOcchialiDX l ON l.Occhiale=o.ID"))
+            Assert.AreEqual(Sqlite("Database.mdb", "SELECT ID FROM LentiOcchialiDX"), Casella(scheda, "TextBox47").Text)
+            scheda.Close()
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual("055123|333444555", Sqlite("Database.mdb", "SELECT Tel2,Cell1 FROM Anagrafica"))
+        Assert.AreEqual("1", Sqlite("Database.mdb", "SELECT count(*) FROM TessereFidelity WHERE IDCliente=(SELECT ID FROM Anagrafica)"))
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+    End Sub
+
+    <Test>
+    Public Sub SchedaClienteStampaVisitaSchedaConformitaPrivacyELettera()
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Accedi(messaggi)
+        Dim pdf As String()
+        Try
+            Sqlite("Database.mdb", "INSERT INTO DatiFatture (ID,Nome,Via,N,CAP,Citta,Stato,Piva,CF,Reg,Logo) VALUES (0,'Ottica Sole','Via Roma','1','50100','Firenze','Italia','01234567890','','','')")
+            Sqlite("Database.mdb", "INSERT INTO Anagrafica (RagioneSociale,Cognome,Nome,DataNascita,DomCitta,Tel2) VALUES ('','Rossi','Maria','1970-05-01 00:00:00','Firenze','055123')")
+            Dim scheda As Form = ApriScheda(principale)
+            Premi(scheda, "Button11")
+            Premi(scheda, "Button3")
+            ' Each print as the card opens it: the visit, the card, the 93/42 conformity of the
+            ' glasses and of the contact lenses, a letter; then the privacy consent, answered Yes.
+            pdf = StampaInPDF(Sub()
+                                  For Each voce As String() In {New String() {"Button21", "Stampavisite", "Button1"}, New String() {"Button22", "StampaSchedaCliente", "Button1"},
+                                                                New String() {"Button23", "StampaConformita", "Button1"}, New String() {"Button52", "StampaconformitaLAC", "Button1"}}
+                                      Premi(scheda, voce(0))
+                                      Premi(Modulo(voce(1)), voce(2))
+                                      Modulo(voce(1)).Close()
+                                  Next
+                                  Premi(scheda, "Button36")
+                                  Dim lettera As Form = Modulo("Lettere")
+                                  Scrivi(lettera, "TextBox3", "Gentile cliente, le sue lenti sono pronte.")
+                                  Premi(lettera, "Button1")
+                                  Premi(scheda, "Button25")
+                              End Sub, 6)
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual("1", Sqlite("Database.mdb", "SELECT count(*) FROM Privacy"))
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+    End Sub
+
+    <Test>
+    Public Sub SchedaClienteDettagliCondizioni21PuntiEMail()
+        Dim posta As String = Path.Combine(Application.StartupPath, "PostaClienti")
+        If Directory.Exists(posta) Then Directory.Delete(posta, True)
+        Dim smtp As Process = Process.Start(New ProcessStartInfo("mono", """" & Path.Combine(Application.StartupPath, "Smtp.exe") & """ 25 """ & posta & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        smtp.StandardOutput.ReadLine() ' listening
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Accedi(messaggi)
+        Try
+            Sqlite("Database.mdb", "INSERT INTO DatiMail (ID,Mail,Mittente) VALUES (0,'negozio@ottica.example','Ottica Sole')")
+            Sqlite("Database.mdb", "INSERT INTO SMTP (ID,SMTP) VALUES (0,'127.0.0.1')")
+            Sqlite("Database.mdb", "INSERT INTO Anagrafica (RagioneSociale,Cognome,Nome,DataNascita,Mail1) VALUES ('','Rossi','Maria','1970-05-01 00:00:00','maria@example.org')")
+            Dim scheda As Form = ApriScheda(principale)
+            Premi(scheda, "Button12")
+            Scrivi(scheda, "TextBox12", "Classic", "TextBox13", "M12", "TextBox19", "8001234567895")
+            Premi(scheda, "Button13")
+            Premi(scheda, "Button15")
+            Premi(scheda, "Button17")
+            ' The details of the right lens and of the frame, saved from their forms.
+            Premi(scheda, "Button8")
+            Dim lente As Form = Modulo("DettagliLenteDX")
+            Scrivi(lente, "TextBox3", "Progressiva", "TextBox4", "Zeiss")
+            Premi(lente, "Button2")
+            lente.Close()
+            Premi(scheda, "Button29")
+            Premi(Modulo("DettagliMontatura"), "Button2")
+            Modulo("DettagliMontatura").Close()
+            ' The sale conditions show the client and the frame of the glasses.
+            Premi(scheda, "Button16")
+            Dim condizioni As Form = Modulo("CondizioniVendita")
+            Assert.AreEqual(Sqlite("Database.mdb", "SELECT ID FROM Anagrafica") & "|Rossi Maria|Classic M12|8001234567895",
+                            String.Join("|", {"TextBox4", "TextBox1", "TextBox3", "TextBox19"}.Select(Function(n) Casella(condizioni, n).Text)))
+            condizioni.Close()
+            ' The 21-point exam: its button shows only with the module (Table19 21P), so the form
+            ' is opened as the button opens it, behind that check.
+            Dim esame As Form = Apri("_21punti")
+            Scrivi(esame, "TextBox2", "+0,50", "TextBox22", "4 D")
+            Premi(esame, "Button1")
+            esame.Close()
+            ' An e-mail to the client, through the SMTP stand-in.
+            Premi(scheda, "Button19")
+            Dim mail As Form = Modulo("ScriviMail")
+            Assert.AreEqual("maria@example.org", Casella(mail, "TextBox4").Text)
+            Scrivi(mail, "TextBox6", "Occhiali pronti", "TextBox3", "Gli occhiali sono pronti.")
+            Premi(mail, "Button1")
+        Finally
+            Esci(principale)
+            smtp.Kill()
+        End Try
+        Assert.AreEqual("Progressiva|Zeiss", Sqlite("Database.mdb", "SELECT TipoLente,Fornitore FROM DettaglioLenteDX WHERE Lente=(SELECT ID FROM LentiOcchialiDX)"))
+        Assert.AreEqual("1", Sqlite("Database.mdb", "SELECT count(*) FROM DettaglioMontatura WHERE Occhiale=(SELECT ID FROM Occhiali)"))
+        Assert.AreEqual("+0,50|4 D", Sqlite("Database.mdb", "SELECT CampoA3,CampoA23 FROM Scheda21Punti WHERE CampoA1=(SELECT ID FROM Anagrafica)"))
+        Dim testo As String = File.ReadAllText(Directory.GetFiles(posta, "*.eml").Single())
+        StringAssert.Contains("To: maria@example.org", testo)
+        StringAssert.Contains("Subject: Occhiali pronti", testo)
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+    End Sub
+
+    <Test>
+    Public Sub SituazioneBusteNuovaModificaStampaEdElimina()
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Accedi(messaggi)
+        Dim pdf As String()
+        Try
+            Sqlite("Database.mdb", "INSERT INTO DatiFatture (ID,Nome,Via,N,CAP,Citta,Stato,Piva,CF,Reg,Logo) VALUES (0,'Ottica Sole','Via Roma','1','50100','Firenze','Italia','01234567890','','','')")
+            Sqlite("Database.mdb", "INSERT INTO Anagrafica (RagioneSociale,Cognome,Nome,DataNascita) VALUES ('','Rossi','Maria','1970-05-01 00:00:00'),('','Bianchi','Luca','1980-01-01 00:00:00')")
+            ' A new envelope, from the card of the client (BUSTA LAVORO): prices above the deposit, compiled today.
+            Dim scheda As Form = ApriScheda(principale)
+            Dim griglia As DataGridView = Casella(Modulo("AnagraficaClienti"), "DataGridView1")
+            Premi(scheda, "Button37")
+            Dim buste As Form = Modulo("Stampabusta")
+            Attendi(Function() buste.Visible)
+            Assert.AreEqual("Bianchi Luca", CType(Casella(buste, "ComboBox1"), ComboBox).Text)
+            Scrivi(buste, "TextBox6", "120,00", "TextBox7", "80,00", "TextBox11", "50,00")
+            CType(Casella(buste, "CheckBox7"), CheckBox).Checked = True
+            Premi(buste, "Button4")
+            buste.Close()
+            scheda.Close()
+            Dim IDCliente As String = Sqlite("Database.mdb", "SELECT ID FROM Anagrafica WHERE Cognome='Bianchi'")
+            Assert.AreEqual(IDCliente & "|120.0|80.0|50.0|Si", Sqlite("Database.mdb", "SELECT CampoA1,CampoD1,CampoD2,CampoV1,CampoA7 FROM Table08 WHERE CODICE='buste'"))
+            Assert.AreEqual("Acconto|" & IDCliente, Sqlite("Database.mdb", "SELECT Campo2,Cliente FROM Scadenzario WHERE Buste=(SELECT ID FROM Table08)"))
+            ' Anagrafiche > Situazione Buste: the envelopes of the client chosen; the one chosen in the list,
+            ' its deposit raised to the total, modified and its reminder done; printed; deleted.
+            Programma.Premi(principale, "SituazioneBusteToolStripMenuItem")
+            buste = Modulo("Stampabusta")
+            Attendi(Function() buste.Visible)
+            Dim clienti As ComboBox = Casella(buste, "ComboBox1")
+            Assert.AreEqual({"Bianchi Luca", "Rossi Maria"}, clienti.Items.Cast(Of String).ToArray())
+            griglia = Casella(buste, "DataGridView1")
+            clienti.SelectedIndex = 1
+            Assert.AreEqual(0, griglia.RowCount)
+            clienti.SelectedIndex = 0
+            Assert.AreEqual(1, griglia.RowCount)
+            Assert.AreEqual("Bianchi Luca", griglia.Item(5, 0).Value)
+            Clicca(buste, griglia, 0)
+            Assert.AreEqual("120", Casella(buste, "TextBox6").Text)
+            Scrivi(buste, "TextBox11", "200,00")
+            Premi(buste, "Button3")
+            Assert.AreEqual("200.0|S", Sqlite("Database.mdb", "SELECT CampoV1,Fatto FROM Table08,Scadenzario WHERE Buste=Table08.ID"))
+            pdf = StampaInPDF(Sub() Premi(buste, "Button1"))
+            Clicca(buste, griglia, 0)
+            RispondiSi("Eliminare definitivamente la busta", Sub() Premi(buste, "Button5"))
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual("0", Sqlite("Database.mdb", "SELECT count(*) FROM Table08"))
+        Assert.AreEqual("Busta Salvata.|Busta Modificata.", String.Join("|", messaggi.Where(Function(m) m.StartsWith("Busta"))))
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+    End Sub
+
+    ' The card of the first client of the register, opened as the user opens it: Anagrafiche >
+    ' Anagrafica Clienti, VISUALIZZA LA SCHEDA.
+    Private Shared Function ApriScheda(ByVal principale As Form) As Form
+        Programma.Premi(principale, "ClientiToolStripMenuItem1")
+        Dim registro As Form = Modulo("AnagraficaClienti")
+        Attendi(Function() registro.Visible)
+        Premi(registro, "Button5")
+        Dim scheda As Form = Modulo("SchedaCliente")
+        Attendi(Function() scheda.Visible)
+        Return scheda
+    End Function
+
+    ' The PDFs that a print started by azione gives on the cups-pdf printer (stubs/print/setup).
+    Private Shared Function StampaInPDF(ByVal azione As Action, Optional ByVal quanti As Integer = 1) As String()
+        Dim cartella As String = Path.Combine(Application.StartupPath, "Stampe")
+        If Directory.Exists(cartella) Then Directory.Delete(cartella, True)
+        EseguiStub("print", "setup", """" & cartella & """")
+        ConDialoghi(azione)
+        Dim pdf As String() = {}
+        For i As Integer = 1 To 300
+            pdf = Directory.GetFiles(cartella, "*.pdf")
+            If pdf.Length >= quanti Then Exit For
+            Threading.Thread.Sleep(200)
+        Next
+        Threading.Thread.Sleep(500)
+        Assert.GreaterOrEqual(pdf.Length, quanti, "PDF in " & cartella)
+        Return pdf
+    End Function
+
+    ' azione run with its dialogs answered as a user answers them: a print preview printed and
+    ' closed with the preview's own buttons, a folder or file dialog confirmed (OK) on what the
+    ' test set in it.
+    Private Shared Sub ConDialoghi(ByVal azione As Action)
+        Dim timer As New Timer With {.Interval = 100}
+        AddHandler timer.Tick, Sub()
+                                   For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                                       If Not f.Visible Then Continue For
+                                       If f.GetType().Name = "PrintPreviewDialog" Then
+                                           Dim pulsanti As ToolStripItemCollection = f.Controls.OfType(Of ToolStrip)().Single().Items
+                                           pulsanti("Stampa").PerformClick()
+                                           pulsanti("Chiudi").PerformClick()
+                                       ElseIf f.Modal AndAlso f.GetType().Assembly Is GetType(Form).Assembly AndAlso f.GetType().Name <> "MessageBoxForm" Then
+                                           f.DialogResult = DialogResult.OK
+                                       End If
+                                   Next
+                               End Sub
+        timer.Start()
+        Try
+            azione()
+        Finally
+            timer.Stop()
+        End Try
+    End Sub
+
+    ' azione run with the Yes/No message box whose text begins with testo answered Yes, as a user
+    ' answers it: the shared answerer (Programma) takes only a text that ends in "?" for a
+    ' question, so it waits meanwhile.
+    Private Shared Sub RispondiSi(ByVal testo As String, ByVal azione As Action)
+        Dim condiviso As Timer = GetType(Programma).GetField("Risponditore", Reflection.BindingFlags.Static Or Reflection.BindingFlags.NonPublic).GetValue(Nothing)
+        Dim timer As New Timer With {.Interval = 100}
+        AddHandler timer.Tick, Sub()
+                                   For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                                       Dim campo As Reflection.FieldInfo = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+                                       If f.Visible AndAlso campo IsNot Nothing Then f.DialogResult = If(CStr(campo.GetValue(f)).StartsWith(testo), DialogResult.Yes, DialogResult.OK)
+                                   Next
+                               End Sub
+        condiviso.Stop()
+        timer.Start()
+        Try
+            azione()
+        Finally
+            timer.Stop()
+            condiviso.Start()
+        End Try
+    End Sub
+
+    ' A row of the form's DataGridView1 clicked with the left button (its MouseClick handler).
+    Private Shared Sub Clicca(ByVal form As Form, ByVal griglia As DataGridView, ByVal riga As Integer)
+        griglia.CurrentCell = griglia.Item(1, riga)
+        form.GetType().GetMethod("DataGridView1_MouseClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(form, New Object() {griglia, New MouseEventArgs(MouseButtons.Left, 1, 10, 10, 0)})
+    End Sub
+
     ' Boxes of the form filled as a user types them: name, text, name, text...
     Private Shared Sub Scrivi(ByVal form As Form, ByVal ParamArray valori() As String)
         For i As Integer = 0 To valori.Length - 1 Step 2
