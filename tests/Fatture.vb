@@ -15,7 +15,7 @@ Public Class Fatture
         Dim messaggi As New List(Of String)
         Dim principale As Standard.Principale = Accedi(messaggi)
         Try
-            Sqlite("Database.mdb", DatiSocietari & "INSERT INTO Anagrafica (RagioneSociale,Cognome,Nome,CodiceFiscale) VALUES ('','Rossi','Mario','RSSMRA'),('','Verdi','Anna','VRDNNA')")
+            Sqlite("Database.mdb", DatiSocietari & DueClienti)
             Premi(principale, "ToolStripMenuItem11")
             Dim form As Form = Modulo("InsFattura")
             Attendi(Function() form.Visible)
@@ -35,7 +35,7 @@ Public Class Fatture
         Dim principale As Standard.Principale = Accedi(messaggi)
         Try
             PassaAMySql(principale)
-            Mysql(DatiSocietari & "INSERT INTO Anagrafica (RagioneSociale,Cognome,Nome,CodiceFiscale) VALUES ('','Rossi','Mario','RSSMRA'),('','Verdi','Anna','VRDNNA')")
+            Mysql(DatiSocietari & DueClienti)
             messaggi.Clear()
             Premi(principale, "ToolStripMenuItem11")
             Dim form As Form = Modulo("zInsFattura")
@@ -50,8 +50,204 @@ Public Class Fatture
         End Try
     End Sub
 
+    ' Emetti Fattura: a client picked, rows added (Ricava IVA, Calcola %), one modified, the rows of a
+    ' first try cleared, the preview looked at, then EMETTI and its two copies printed.
+    <Test>
+    Public Sub InsFatturaEmetteEStampaUnaFatturaConDueRighe()
+        EmettiFattura(False)
+    End Sub
+
+    <Test>
+    Public Sub zInsFatturaEmetteEStampaUnaFatturaConDueRighe()
+        EmettiFattura(True)
+    End Sub
+
+    Private Sub EmettiFattura(ByVal remoto As Boolean)
+        Dim cartella As String = ""
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Dim anteprime As New List(Of String)
+        Dim timer As Timer = ChiudiAnteprime(anteprime)
+        Try
+            If remoto Then PassaAMySql(principale) : messaggi.Clear()
+            Scrivi(remoto, DatiSocietari & DueClienti & Tabelle)
+            Premi(principale, "ToolStripMenuItem11")
+            Dim form As Form = Modulo(If(remoto, "zInsFattura", "InsFattura"))
+            Attendi(Function() form.Visible)
+            Riga(form, "1", "Prova", "10", "22", "0")
+            Clic(form, "Button8") ' CANCELLA TUTTO
+            Assert.AreEqual(0, CType(Casella(form, "DataGridView1"), DataGridView).RowCount)
+            messaggi.Clear()
+            CType(Casella(form, "ComboBox1"), ComboBox).SelectedIndex = 1
+            Riga(form, "2", "Montatura", "122", "22", "0", "Button4") ' Ricava IVA: 122 lordo = 100 netto
+            Riga(form, "1", "Lente", "50", "22", "10", "Button9") ' Calcola %: 10% di 50 = 5
+            ' The first row modified: three frames instead of two.
+            Dim righe As DataGridView = Casella(form, "DataGridView1")
+            righe.CurrentCell = righe.Rows(0).Cells(3)
+            Invoca(righe, "OnCellClick", New DataGridViewCellEventArgs(3, 0))
+            Casella(form, "TextBox10").Text = "3"
+            Clic(form, "Button10")
+            Assert.AreEqual("300,00|366,00|50,00|54,90", String.Join("|", {righe.Rows(0).Cells(5).Value, righe.Rows(0).Cells(8).Value, righe.Rows(1).Cells(5).Value, righe.Rows(1).Cells(8).Value}))
+            CType(Casella(form, "ComboBox4"), ComboBox).SelectedIndex = 0
+            Clic(form, "Button7") ' ANTEPRIMA
+            cartella = Stampante()
+            Clic(form, "Button6") ' EMETTI
+            Assert.AreEqual({"Fattura emessa", "Si desidera stampare 2 copie della fattura appena emessa?"}, messaggi.Skip(1).ToArray())
+            StringAssert.EndsWith("La fattura sarà emessa con i dati visualizzati.", messaggi(0))
+            Assert.AreEqual(1, anteprime.Count)
+        Finally
+            timer.Stop()
+            Esci(principale)
+        End Try
+        Assert.AreEqual("1|Contanti", Leggi(remoto, "SELECT Numero,Pagamento FROM Fatture"))
+        Assert.AreEqual("Verdi|Anna", Leggi(remoto, "SELECT Cognome,Nome FROM ClienteFattura"))
+        Assert.AreEqual("Montatura|3|100|0.22" & vbLf & "Lente|1|50|0.22", Leggi(remoto, "SELECT Descrizione,Quantità,PrezzoUni,AliquotaIVA FROM ContenutoFattura ORDER BY ID"))
+        Assert.AreEqual("1", Leggi(remoto, "SELECT count(*) FROM IvaFatture"))
+        Assert.AreEqual(2, Pdf(cartella, 2))
+    End Sub
+
+    ' Emetti Fattura IMMEDIATA: a row at 4% VAT (on the Access files tagged with the Sistema TS expense
+    ' type), the split payment row and a new number (their buttons stay locked in the demo and without
+    ' the Plus module, so their handlers are called as the buttons call them), then IMMEDIATA.
+    <Test>
+    Public Sub InsFatturaImmediataConTipologiaSpesaSplitPaymentENuovoNumero()
+        FatturaImmediata(False)
+    End Sub
+
+    <Test>
+    Public Sub zInsFatturaImmediataConSplitPaymentENuovoNumero()
+        FatturaImmediata(True)
+    End Sub
+
+    Private Sub FatturaImmediata(ByVal remoto As Boolean)
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Dim timer As Timer = RispondiInputBox("7")
+        Try
+            If remoto Then PassaAMySql(principale)
+            Scrivi(remoto, DatiSocietari & DueClienti & Tabelle)
+            messaggi.Clear()
+            Premi(principale, "ToolStripMenuItem11")
+            Dim form As Form = Modulo(If(remoto, "zInsFattura", "InsFattura"))
+            Attendi(Function() form.Visible)
+            CType(Casella(form, "ComboBox1"), ComboBox).SelectedIndex = 1
+            Riga(form, "1", "Occhiali", "100", "4", "0")
+            Chiama(form, "Button12_Click") ' Split payment
+            Chiama(form, "Button11_Click") ' Cambia numero
+            Assert.AreEqual("7", Casella(form, "TextBox1").Text)
+            CType(Casella(form, "ComboBox4"), ComboBox).SelectedIndex = 0
+            Clic(form, "Button2") ' IMMEDIATA
+            Assert.Contains("Fattura emessa", messaggi)
+            If Not remoto Then Assert.AreEqual("Impostare la riga di fattura come (AD) per l'invio al Sistema TS?", messaggi(0))
+        Finally
+            timer.Stop()
+            Esci(principale)
+        End Try
+        Assert.AreEqual("7", Leggi(remoto, "SELECT Numero FROM Fatture"))
+        Assert.AreEqual(If(remoto, "Occhiali", "Occhiali (AD) ") & "|100|4" & vbLf & "IVA a Vs. carico ex art.17-ter,DPR n.633/72|0|0", Leggi(remoto, "SELECT Descrizione,PrezzoUni,CAST(ROUND(AliquotaIVA*100) AS INTEGER) FROM ContenutoFattura ORDER BY ID"))
+    End Sub
+
     ' The shop's header (the company data) that the invoice forms ask for before they open.
-    Private Const DatiSocietari As String = "INSERT INTO DatiFatture (ID,Nome,Via,N,CAP,Citta,Stato,Piva,CF,Provincia) VALUES (1,'Ottica Prova','Via Dante','3','20100','Milano','Italia','01234567890','01234567890','MI');"
+    Private Const DatiSocietari As String = "INSERT INTO DatiFatture (ID,Nome,Via,N,CAP,Citta,Stato,Piva,CF,Reg,Logo) VALUES (0,'Ottica Prova','Via Dante','3','20100','Milano','Italia','01234567890','01234567890','','');"
+
+    Private Const DueClienti As String = "INSERT INTO Anagrafica (RagioneSociale,Cognome,Nome,CodiceFiscale) VALUES ('','Rossi','Mario','RSSMRA'),('','Verdi','Anna','VRDNNA');"
+    Private Const Tabelle As String = "INSERT INTO Pagamento (Nome) VALUES ('Contanti');INSERT INTO Misura (Nome) VALUES ('pz');"
+
+    ' A button of the form pressed, as its user presses it.
+    Private Shared Sub Clic(ByVal form As Form, ByVal pulsante As String)
+        CType(Casella(form, pulsante), Button).PerformClick()
+    End Sub
+
+    ' A protected member of a control (OnCellClick ...) called as the screen calls it.
+    Private Shared Sub Invoca(ByVal controllo As Object, ByVal metodo As String, ByVal argomento As Object)
+        controllo.GetType().GetMethod(metodo, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(controllo, New Object() {argomento})
+    End Sub
+
+    ' A document row typed in the row fields (the first unit, quantity, description, price, VAT rate, discount), the
+    ' helper button pressed when one is given (Ricava IVA, Calcola %), then Inserisci riga.
+    Private Shared Sub Riga(ByVal form As Form, ByVal quantita As String, ByVal descrizione As String, ByVal prezzo As String, ByVal iva As String, ByVal sconto As String, Optional ByVal aiuto As String = "")
+        CType(Casella(form, "ComboBox2"), ComboBox).SelectedIndex = 0
+        Casella(form, "TextBox10").Text = quantita
+        Casella(form, "TextBox11").Text = descrizione
+        Casella(form, "TextBox12").Text = prezzo
+        Dim aliquote As ComboBox = Casella(form, "ComboBox3")
+        aliquote.SelectedIndex = aliquote.Items.IndexOf(iva)
+        Casella(form, "TextBox14").Text = sconto
+        If aiuto <> "" Then Clic(form, aiuto)
+        Clic(form, "Button5")
+    End Sub
+
+    ' The printer stand-in set up to write its PDFs in a fresh folder, which is returned.
+    Private Shared Function Stampante() As String
+        Dim cartella As String = Path.Combine(Application.StartupPath, "Stampe")
+        If Directory.Exists(cartella) Then Directory.Delete(cartella, True)
+        EseguiStub("print", "setup", """" & cartella & """")
+        Return cartella
+    End Function
+
+    ' The number of PDFs in the folder, once quanti have come (or after a minute).
+    Private Shared Function Pdf(ByVal cartella As String, ByVal quanti As Integer) As Integer
+        Dim file As String() = {}
+        For i As Integer = 1 To 300
+            file = Directory.GetFiles(cartella, "*.pdf", SearchOption.AllDirectories)
+            If file.Length >= quanti Then Exit For
+            Threading.Thread.Sleep(200)
+        Next
+        Threading.Thread.Sleep(500)
+        Return file.Count(Function(f) Text.Encoding.ASCII.GetString(IO.File.ReadAllBytes(f), 0, 4) = "%PDF")
+    End Function
+
+    ' A timer that closes each print preview the program shows (its Chiudi button), recording the
+    ' pages it rendered.
+    Private Shared Function ChiudiAnteprime(ByVal anteprime As List(Of String)) As Timer
+        Dim timer As New Timer With {.Interval = 100}
+        AddHandler timer.Tick, Sub()
+                                   For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                                       If f.GetType().Name = "PrintPreviewDialog" AndAlso f.Visible Then
+                                           anteprime.Add(f.Text)
+                                           f.Controls.OfType(Of ToolStrip)().Single().Items("Chiudi").PerformClick()
+                                       End If
+                                   Next
+                               End Sub
+        timer.Start()
+        Return timer
+    End Function
+
+    ' A timer that answers the input box the program shows (a plain form with a box and OK) with valore.
+    Private Shared Function RispondiInputBox(ByVal valore As String) As Timer
+        Dim timer As New Timer With {.Interval = 100}
+        AddHandler timer.Tick, Sub()
+                                   For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                                       If f.GetType() Is GetType(Form) AndAlso f.Visible AndAlso f.Controls.OfType(Of TextBox).Any() Then
+                                           f.Controls.OfType(Of TextBox).First().Text = valore
+                                           f.Controls.OfType(Of Button).First(Function(b) b.Text = "OK").PerformClick()
+                                       End If
+                                   Next
+                               End Sub
+        timer.Start()
+        Return timer
+    End Function
+
+    ' Statements run on the Access file (sqlite3) or, remoto, on MariaDB.
+    Private Shared Sub Scrivi(ByVal remoto As Boolean, ByVal sql As String)
+        If remoto Then Mysql(sql) Else Sqlite("Database.mdb", sql)
+    End Sub
+
+    ' A query's rows as sqlite3 prints them (columns joined by |, rows by a line feed), on the Access
+    ' file or, remoto, on MariaDB.
+    Private Shared Function Leggi(ByVal remoto As Boolean, ByVal sql As String) As String
+        If Not remoto Then Return Sqlite("Database.mdb", sql)
+        Dim righe As New List(Of String)
+        Using cn As New MySqlConnection(Server)
+            cn.Open()
+            Using dr As MySqlDataReader = New MySqlCommand(sql, cn).ExecuteReader()
+                While dr.Read()
+                    righe.Add(String.Join("|", Enumerable.Range(0, dr.FieldCount).Select(Function(i) Convert.ToString(dr(i), Globalization.CultureInfo.InvariantCulture))))
+                End While
+            End Using
+        End Using
+        Return String.Join(vbLf, righe)
+    End Function
 
     ' A statement run on the remote database (contabilita); the first column of its first row.
     Private Shared Function Mysql(ByVal sql As String) As Object

@@ -22,6 +22,7 @@ Partial Class zInsFattura
     'Non modificarla nell'editor del codice.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(zInsFattura))
         Me.CheckBox4 = New System.Windows.Forms.CheckBox
         Me.Button2 = New System.Windows.Forms.Button
         Me.Button4 = New System.Windows.Forms.Button
@@ -141,20 +142,19 @@ Partial Class zInsFattura
         CType(Me.PictureBox1, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.DataGridView1, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.CheckBox4.AutoSize = True
-        Me.CheckBox4.Location = New System.Drawing.Point(168, 54)
+        Me.CheckBox4.Location = New System.Drawing.Point(502, 440)
         Me.CheckBox4.Name = "CheckBox4"
-        Me.CheckBox4.Size = New System.Drawing.Size(94, 17)
+        Me.CheckBox4.Size = New System.Drawing.Size(85, 17)
         Me.CheckBox4.TabIndex = 646
-        Me.CheckBox4.Text = "Da Anagrafica"
+        Me.CheckBox4.Text = "Marchio CE"
         Me.CheckBox4.UseVisualStyleBackColor = True
         Me.Button2.BackColor = System.Drawing.Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer))
-        Me.Button2.Location = New System.Drawing.Point(754, 480)
+        Me.Button2.Location = New System.Drawing.Point(878, 540)
         Me.Button2.Name = "Button2"
-        Me.Button2.Size = New System.Drawing.Size(86, 21)
+        Me.Button2.Size = New System.Drawing.Size(99, 30)
         Me.Button2.TabIndex = 645
-        Me.Button2.Text = "Modifica riga"
+        Me.Button2.Text = "IMMEDIATA"
         Me.Button2.UseVisualStyleBackColor = False
-        Me.Button2.Visible = False
         Me.Button4.Enabled = False
         Me.Button4.Location = New System.Drawing.Point(517, 536)
         Me.Button4.Name = "Button4"
@@ -162,49 +162,46 @@ Partial Class zInsFattura
         Me.Button4.TabIndex = 644
         Me.Button4.Text = "Ricava iva"
         Me.Button4.UseVisualStyleBackColor = True
-        Me.TextBox1.Location = New System.Drawing.Point(550, 8)
+        Me.TextBox1.Location = New System.Drawing.Point(430, 8)
         Me.TextBox1.Name = "TextBox1"
-        Me.TextBox1.Size = New System.Drawing.Size(30, 20)
+        Me.TextBox1.Size = New System.Drawing.Size(45, 20)
         Me.TextBox1.TabIndex = 643
-        Me.TextBox1.Visible = False
         Me.Label32.AutoSize = True
-        Me.Label32.Location = New System.Drawing.Point(506, 11)
+        Me.Label32.Location = New System.Drawing.Point(548, 11)
         Me.Label32.Name = "Label32"
-        Me.Label32.Size = New System.Drawing.Size(38, 13)
+        Me.Label32.Size = New System.Drawing.Size(36, 13)
         Me.Label32.TabIndex = 642
-        Me.Label32.Text = "Giorno"
-        Me.Label32.Visible = False
+        Me.Label32.Text = "Data :"
         Me.CheckBox3.AutoSize = True
         Me.CheckBox3.Location = New System.Drawing.Point(268, 443)
         Me.CheckBox3.Name = "CheckBox3"
-        Me.CheckBox3.Size = New System.Drawing.Size(128, 17)
+        Me.CheckBox3.Size = New System.Drawing.Size(100, 17)
         Me.CheckBox3.TabIndex = 641
-        Me.CheckBox3.Text = "Prezzi dettaglio (totali)"
+        Me.CheckBox3.Text = "IVA per cassa"
         Me.CheckBox3.UseVisualStyleBackColor = True
-        Me.CheckBox3.Visible = False
         Me.CheckBox2.AutoSize = True
         Me.CheckBox2.Location = New System.Drawing.Point(268, 420)
         Me.CheckBox2.Name = "CheckBox2"
-        Me.CheckBox2.Size = New System.Drawing.Size(138, 17)
+        Me.CheckBox2.Size = New System.Drawing.Size(150, 17)
         Me.CheckBox2.TabIndex = 640
-        Me.CheckBox2.Text = "Prezzi dettaglio (parziali)"
+        Me.CheckBox2.Text = "Stampa ""Via"" nell'indirizzo"
         Me.CheckBox2.UseVisualStyleBackColor = True
-        Me.CheckBox2.Visible = False
         Me.ComboBox9.FormattingEnabled = True
         Me.ComboBox9.Location = New System.Drawing.Point(215, 8)
         Me.ComboBox9.Name = "ComboBox9"
         Me.ComboBox9.Size = New System.Drawing.Size(111, 21)
         Me.ComboBox9.TabIndex = 635
+        Me.ComboBox9.Visible = False
         Me.Label1.AutoSize = True
-        Me.Label1.Location = New System.Drawing.Point(341, 11)
+        Me.Label1.Location = New System.Drawing.Point(403, 11)
         Me.Label1.Name = "Label1"
-        Me.Label1.Size = New System.Drawing.Size(44, 13)
+        Me.Label1.Size = New System.Drawing.Size(25, 13)
         Me.Label1.TabIndex = 639
-        Me.Label1.Text = "Numero"
+        Me.Label1.Text = "N° :"
         Me.ComboBox7.FormattingEnabled = True
-        Me.ComboBox7.Location = New System.Drawing.Point(393, 8)
+        Me.ComboBox7.Location = New System.Drawing.Point(350, 8)
         Me.ComboBox7.Name = "ComboBox7"
-        Me.ComboBox7.Size = New System.Drawing.Size(107, 21)
+        Me.ComboBox7.Size = New System.Drawing.Size(45, 21)
         Me.ComboBox7.TabIndex = 636
         Me.Label2.AutoSize = True
         Me.Label2.Location = New System.Drawing.Point(178, 11)
@@ -212,18 +209,20 @@ Partial Class zInsFattura
         Me.Label2.Size = New System.Drawing.Size(33, 13)
         Me.Label2.TabIndex = 638
         Me.Label2.Text = "Mese"
+        Me.Label2.Visible = False
         Me.Label31.AutoSize = True
-        Me.Label31.Location = New System.Drawing.Point(13, 11)
+        Me.Label31.Location = New System.Drawing.Point(272, 11)
         Me.Label31.Name = "Label31"
-        Me.Label31.Size = New System.Drawing.Size(32, 13)
+        Me.Label31.Size = New System.Drawing.Size(75, 13)
         Me.Label31.TabIndex = 637
-        Me.Label31.Text = "Anno"
+        Me.Label31.Text = "Numerazione :"
         Me.ComboBox8.Enabled = False
         Me.ComboBox8.FormattingEnabled = True
         Me.ComboBox8.Location = New System.Drawing.Point(10, 52)
         Me.ComboBox8.Name = "ComboBox8"
         Me.ComboBox8.Size = New System.Drawing.Size(152, 21)
         Me.ComboBox8.TabIndex = 634
+        Me.ComboBox8.Visible = False
         Me.Label18.AutoSize = True
         Me.Label18.Location = New System.Drawing.Point(135, 552)
         Me.Label18.Name = "Label18"
@@ -293,7 +292,7 @@ Partial Class zInsFattura
         Me.Button6.Name = "Button6"
         Me.Button6.Size = New System.Drawing.Size(99, 36)
         Me.Button6.TabIndex = 625
-        Me.Button6.Text = "REVISIONE FATTURA"
+        Me.Button6.Text = "EMETTI FATTURA"
         Me.Button6.UseVisualStyleBackColor = False
         Me.Button5.Enabled = False
         Me.Button5.Location = New System.Drawing.Point(754, 505)
@@ -390,15 +389,15 @@ Partial Class zInsFattura
         Me.TextBox23.Location = New System.Drawing.Point(581, 408)
         Me.TextBox23.MaxLength = 4
         Me.TextBox23.Name = "TextBox23"
-        Me.TextBox23.Size = New System.Drawing.Size(37, 20)
+        Me.TextBox23.Size = New System.Drawing.Size(90, 20)
         Me.TextBox23.TabIndex = 610
-        Me.TextBox23.Text = "30"
+        Me.TextBox23.Text = ""
         Me.Label30.AutoSize = True
         Me.Label30.Location = New System.Drawing.Point(502, 411)
         Me.Label30.Name = "Label30"
-        Me.Label30.Size = New System.Drawing.Size(84, 13)
+        Me.Label30.Size = New System.Drawing.Size(75, 13)
         Me.Label30.TabIndex = 609
-        Me.Label30.Text = "Validità (giorni) : "
+        Me.Label30.Text = "N° scontrino :"
         Me.Label28.AutoSize = True
         Me.Label28.BackColor = System.Drawing.SystemColors.ControlDark
         Me.Label28.Location = New System.Drawing.Point(13, 393)
@@ -690,15 +689,15 @@ Partial Class zInsFattura
         Me.Label10.TabIndex = 566
         Me.Label10.Text = "Via : "
         Me.Label3.AutoSize = True
-        Me.Label3.Location = New System.Drawing.Point(7, 36)
+        Me.Label3.Location = New System.Drawing.Point(7, 11)
         Me.Label3.Name = "Label3"
         Me.Label3.Size = New System.Drawing.Size(103, 13)
         Me.Label3.TabIndex = 565
-        Me.Label3.Text = "Cliente Selezionato :"
+        Me.Label3.Text = "Cliente :"
         Me.ComboBox1.FormattingEnabled = True
-        Me.ComboBox1.Location = New System.Drawing.Point(49, 8)
+        Me.ComboBox1.Location = New System.Drawing.Point(55, 8)
         Me.ComboBox1.Name = "ComboBox1"
-        Me.ComboBox1.Size = New System.Drawing.Size(113, 21)
+        Me.ComboBox1.Size = New System.Drawing.Size(205, 21)
         Me.ComboBox1.TabIndex = 564
         Me.PictureBox1.BackColor = System.Drawing.SystemColors.ControlDarkDark
         Me.PictureBox1.Location = New System.Drawing.Point(10, 79)
@@ -769,45 +768,46 @@ Partial Class zInsFattura
         '
         'TextBox2
         '
-        Me.TextBox2.Location = New System.Drawing.Point(12, 636)
+        Me.TextBox2.Location = New System.Drawing.Point(585, 8)
         Me.TextBox2.Name = "TextBox2"
-        Me.TextBox2.Size = New System.Drawing.Size(140, 20)
+        Me.TextBox2.Size = New System.Drawing.Size(80, 20)
         Me.TextBox2.TabIndex = 900
         '
         'Button9
         '
-        Me.Button9.Location = New System.Drawing.Point(162, 636)
+        Me.Button9.Location = New System.Drawing.Point(677, 536)
         Me.Button9.Name = "Button9"
-        Me.Button9.Size = New System.Drawing.Size(140, 23)
+        Me.Button9.Size = New System.Drawing.Size(71, 23)
         Me.Button9.TabIndex = 901
-        Me.Button9.Text = "Button9"
+        Me.Button9.Text = "Calcola %"
         Me.Button9.UseVisualStyleBackColor = True
         '
         'Button10
         '
-        Me.Button10.Location = New System.Drawing.Point(312, 636)
+        Me.Button10.Location = New System.Drawing.Point(754, 480)
         Me.Button10.Name = "Button10"
-        Me.Button10.Size = New System.Drawing.Size(140, 23)
+        Me.Button10.Size = New System.Drawing.Size(86, 21)
         Me.Button10.TabIndex = 902
-        Me.Button10.Text = "Button10"
+        Me.Button10.Text = "Modifica riga"
+        Me.Button10.Visible = False
         Me.Button10.UseVisualStyleBackColor = True
         '
         'Button11
         '
-        Me.Button11.Location = New System.Drawing.Point(462, 636)
+        Me.Button11.Location = New System.Drawing.Point(478, 7)
         Me.Button11.Name = "Button11"
-        Me.Button11.Size = New System.Drawing.Size(140, 23)
+        Me.Button11.Size = New System.Drawing.Size(62, 23)
         Me.Button11.TabIndex = 903
-        Me.Button11.Text = "Button11"
+        Me.Button11.Text = "Cambia N°"
         Me.Button11.UseVisualStyleBackColor = True
         '
         'Button12
         '
-        Me.Button12.Location = New System.Drawing.Point(612, 636)
+        Me.Button12.Location = New System.Drawing.Point(502, 463)
         Me.Button12.Name = "Button12"
-        Me.Button12.Size = New System.Drawing.Size(140, 23)
+        Me.Button12.Size = New System.Drawing.Size(169, 23)
         Me.Button12.TabIndex = 904
-        Me.Button12.Text = "Button12"
+        Me.Button12.Text = "Split payment"
         Me.Button12.UseVisualStyleBackColor = True
         '
         'PictureBox4
@@ -816,6 +816,7 @@ Partial Class zInsFattura
         Me.PictureBox4.Name = "PictureBox4"
         Me.PictureBox4.Size = New System.Drawing.Size(32, 32)
         Me.PictureBox4.TabIndex = 905
+        Me.PictureBox4.Visible = False
         Me.PictureBox4.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         '
         'PictureBox5
@@ -824,6 +825,7 @@ Partial Class zInsFattura
         Me.PictureBox5.Name = "PictureBox5"
         Me.PictureBox5.Size = New System.Drawing.Size(32, 32)
         Me.PictureBox5.TabIndex = 906
+        Me.PictureBox5.Visible = False
         Me.PictureBox5.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         '
         'PictureBox6
@@ -832,16 +834,20 @@ Partial Class zInsFattura
         Me.PictureBox6.Name = "PictureBox6"
         Me.PictureBox6.Size = New System.Drawing.Size(32, 32)
         Me.PictureBox6.TabIndex = 907
+        Me.PictureBox6.Visible = False
         Me.PictureBox6.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         '
         'PictureBox7
         '
         Me.PictureBox7.Location = New System.Drawing.Point(312, 676)
+        Me.PictureBox7.Image = CType(resources.GetObject("PictureBox7.Image"), System.Drawing.Image)
         Me.PictureBox7.Name = "PictureBox7"
         Me.PictureBox7.Size = New System.Drawing.Size(32, 32)
         Me.PictureBox7.TabIndex = 908
+        Me.PictureBox7.Visible = False
         Me.PictureBox7.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.ClientSize = New System.Drawing.Size(990, 632)
         Me.AutoScroll = True
         Me.Controls.Add(Me.TextBox2)
         Me.Controls.Add(Me.PictureBox4)
