@@ -147,11 +147,117 @@ Public Class Fatture
         Assert.AreEqual(If(remoto, "Occhiali", "Occhiali (AD) ") & "|100|4" & vbLf & "IVA a Vs. carico ex art.17-ter,DPR n.633/72|0|0", Leggi(remoto, "SELECT Descrizione,PrezzoUni,CAST(ROUND(AliquotaIVA*100) AS INTEGER) FROM ContenutoFattura ORDER BY ID"))
     End Sub
 
+    ' Modifica Fattura: invoice 1 of March 2025 picked by year, month and number, a row added and the
+    ' first row modified, the payment changed, the preview looked at, then MODIFICA.
+    <Test>
+    Public Sub ModFatturaModificaRigheEPagamento()
+        ModificaFattura(False)
+    End Sub
+
+    <Test>
+    Public Sub zModFatturaModificaRigheEPagamento()
+        ModificaFattura(True)
+    End Sub
+
+    Private Sub ModificaFattura(ByVal remoto As Boolean)
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Dim anteprime As New List(Of String)
+        Dim timer As Timer = ChiudiAnteprime(anteprime)
+        Try
+            If remoto Then PassaAMySql(principale)
+            Scrivi(remoto, DatiSocietari & DueClienti & Tabelle & UnaFattura)
+            messaggi.Clear()
+            Premi(principale, "ToolStripMenuItem3")
+            Dim form As Form = Modulo(If(remoto, "zModFattura", "ModFattura"))
+            Attendi(Function() form.Visible)
+            Scegli(form, "ComboBox1", "2025")
+            Scegli(form, "ComboBox9", "3")
+            Scegli(form, "ComboBox7", "1")
+            Dim righe As DataGridView = Casella(form, "DataGridView1")
+            Assert.AreEqual(1, righe.RowCount)
+            Assert.AreEqual("Verdi", Casella(form, "TextBox19").Text)
+            Riga(form, "1", "Astuccio", "10", "22", "0")
+            righe.CurrentCell = righe.Rows(0).Cells(3)
+            Invoca(righe, "OnCellClick", New DataGridViewCellEventArgs(3, 0))
+            Casella(form, "TextBox10").Text = "3"
+            Clic(form, "Button2") ' Modifica riga
+            Scegli(form, "ComboBox4", "Bonifico")
+            Clic(form, "Button7") ' ANTEPRIMA
+            Clic(form, "Button6") ' MODIFICA
+            Assert.AreEqual({"La fattura sarà emessa con i dati visualizzati del destinatario.", "Fattura modificata"}, messaggi.ToArray())
+            Assert.AreEqual(1, anteprime.Count)
+        Finally
+            timer.Stop()
+            Esci(principale)
+        End Try
+        Assert.AreEqual("1|10|3|2025|Bonifico", Leggi(remoto, "SELECT Numero,Giorno,Mese,Anno,Pagamento FROM Fatture"))
+        Assert.AreEqual("Montatura|3|100" & vbLf & "Astuccio|1|10", Leggi(remoto, "SELECT Descrizione,Quantità,PrezzoUni FROM ContenutoFattura ORDER BY ID"))
+    End Sub
+
+    ' Cancella Fattura: invoice 1 of March 2025 picked, its client and rows shown, printed, then ELIMINA,
+    ' answered Yes: the invoice, its rows and its Table01 row are gone.
+    <Test>
+    Public Sub DelFatturaEliminaLaFattura()
+        CancellaFattura(False)
+    End Sub
+
+    <Test>
+    Public Sub zDelFatturaEliminaLaFattura()
+        CancellaFattura(True)
+    End Sub
+
+    Private Sub CancellaFattura(ByVal remoto As Boolean)
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Dim anteprime As New List(Of String)
+        Dim timer As Timer = ChiudiAnteprime(anteprime)
+        Try
+            If remoto Then PassaAMySql(principale)
+            Scrivi(remoto, DatiSocietari & DueClienti & Tabelle & UnaFattura)
+            messaggi.Clear()
+            Premi(principale, "ToolStripMenuItem4")
+            Dim form As Form = Modulo(If(remoto, "zDelFattura", "DelFattura"))
+            Attendi(Function() form.Visible)
+            Scegli(form, "ComboBox1", "2025")
+            Scegli(form, "ComboBox9", "3")
+            Scegli(form, "ComboBox7", "1")
+            Dim righe As DataGridView = Casella(form, "DataGridView1")
+            Assert.AreEqual("Montatura|2|100,00|244,00", String.Join("|", {3, 1, 4, 8}.Select(Function(c) righe.Rows(0).Cells(c).Value)))
+            Assert.AreEqual("Verdi|Anna", Casella(form, "TextBox19").Text & "|" & Casella(form, "TextBox21").Text)
+            Clic(form, "Button7") ' ANTEPRIMA
+            Clic(form, "Button6") ' ELIMINA
+            Assert.AreEqual({"Eliminare la Fattura N°1 dell'anno 2025 ?"}, messaggi.Take(1).ToArray())
+            Assert.AreEqual(1, anteprime.Count)
+        Finally
+            timer.Stop()
+            Esci(principale)
+        End Try
+        For Each tabella As String In {"Fatture", "ContenutoFattura", "Table01"}
+            Assert.AreEqual("0", Leggi(remoto, "SELECT count(*) FROM " & tabella), tabella)
+        Next
+    End Sub
+
     ' The shop's header (the company data) that the invoice forms ask for before they open.
     Private Const DatiSocietari As String = "INSERT INTO DatiFatture (ID,Nome,Via,N,CAP,Citta,Stato,Piva,CF,Reg,Logo) VALUES (0,'Ottica Prova','Via Dante','3','20100','Milano','Italia','01234567890','01234567890','','');"
 
     Private Const DueClienti As String = "INSERT INTO Anagrafica (RagioneSociale,Cognome,Nome,CodiceFiscale) VALUES ('','Rossi','Mario','RSSMRA'),('','Verdi','Anna','VRDNNA');"
-    Private Const Tabelle As String = "INSERT INTO Pagamento (Nome) VALUES ('Contanti');INSERT INTO Misura (Nome) VALUES ('pz');"
+    Private Const Tabelle As String = "INSERT INTO Pagamento (Nome) VALUES ('Contanti'),('Bonifico');INSERT INTO Misura (Nome) VALUES ('pz');"
+
+    ' Invoice 1 of 10 March 2025 to the second client, one row, as Emetti Fattura writes it.
+    Private Const UnaFattura As String = "INSERT INTO Fatture (Numero,Giorno,Mese,Anno,Pagamento,ST,SIN,SIM,ARTIVA,Numerazione,IPC,MarchioCE) VALUES (1,10,3,2025,'Contanti','0,00','0,00','0,00','',' ',0,'SI');" &
+        "INSERT INTO IntestazioneFattura (Fattura,Nome,Via,N,CAP,Citta,Stato,Piva,CF,Reg,Logo) VALUES (1,'Ottica Prova','Via Dante','3','20100','Milano','Italia','01234567890','01234567890','','');" &
+        "INSERT INTO IvaFatture (IDFattura,IVA1,IVA2,IVA3,IVA4) VALUES (1,0,4,10,22);" &
+        "INSERT INTO ClienteFattura (Fattura,RagSociale,Cognome,Nome,Via,N,CAP,Città,Piva,CF,Stato,Provincia,Intestazione) VALUES (1,'','Verdi','Anna','','','','','','VRDNNA','','','CN');" &
+        "INSERT INTO ContenutoFattura (Fattura,Descrizione,Un,Quantità,PrezzoUni,AliquotaIVA,Sconto,CODICE,Prez3) VALUES (1,'Montatura','pz',2,100,0.22,0,'',100);" &
+        "INSERT INTO Table01 (CampoA1,CampoA2) VALUES ('1','');"
+
+    ' An item of a list of the form picked by its text.
+    Private Shared Sub Scegli(ByVal form As Form, ByVal lista As String, ByVal voce As String)
+        Dim combo As ComboBox = Casella(form, lista)
+        combo.SelectedIndex = combo.Items.Cast(Of Object).ToList().FindIndex(Function(o) o.ToString() = voce)
+        Assert.GreaterOrEqual(combo.SelectedIndex, 0, lista & ": " & voce)
+    End Sub
 
     ' A button of the form pressed, as its user presses it.
     Private Shared Sub Clic(ByVal form As Form, ByVal pulsante As String)
@@ -170,8 +276,7 @@ Public Class Fatture
         Casella(form, "TextBox10").Text = quantita
         Casella(form, "TextBox11").Text = descrizione
         Casella(form, "TextBox12").Text = prezzo
-        Dim aliquote As ComboBox = Casella(form, "ComboBox3")
-        aliquote.SelectedIndex = aliquote.Items.IndexOf(iva)
+        Scegli(form, "ComboBox3", iva)
         Casella(form, "TextBox14").Text = sconto
         If aiuto <> "" Then Clic(form, aiuto)
         Clic(form, "Button5")

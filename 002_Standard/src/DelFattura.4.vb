@@ -30,7 +30,7 @@ Partial Public Class DelFattura
         e.Handled = True
         'My Application does not allow users to type custom entries.
     End Sub
-    Private Sub ComboBox2_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub ComboBox2_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles ComboBox2.KeyPress
         e.Handled = True
         'My Application does not allow users to type custom entries.
     End Sub
@@ -287,7 +287,7 @@ er:
             Button5.Enabled = False
         End If
     End Sub
-    Private Sub ComboBox2_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ComboBox2_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox2.SelectedIndexChanged
         On Error Resume Next
         Dim ammontare As Double
         Dim qta As Double

@@ -160,8 +160,8 @@ err_:
         ' riempinumeri.
         If ComboBox9.Text <> "Selezionare" Then
             ComboBox7.Enabled = True
-            riempinumeri()
             cancellafattura()
+            riempinumeri()
         End If
 
     End Sub
@@ -199,7 +199,7 @@ err_:
         Try
 
             ' The IDF value comes from the Fatture ID read in riempifattura.
-            cmd = "SELECT iva1,iva2,iva3,iva4 FROM IvaPreventivi WHERE IDfattura=" & IDF & ""
+            cmd = "SELECT iva1,iva2,iva3,iva4 FROM IvaFatture WHERE IDfattura=" & IDF & ""
             objCommand = New OleDb.OleDbCommand(cmd, objConnection)
             objDataReader = objCommand.ExecuteReader()
             objDataReader.Read()

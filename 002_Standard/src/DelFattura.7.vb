@@ -58,15 +58,15 @@ Partial Public Class DelFattura
 
                 DataGridView1.Rows(come).Cells(0).Value = reader.Item(3).ToString
                 DataGridView1.Rows(come).Cells(1).Value = reader.Item(4).ToString
-                DataGridView1.Rows(come).Cells(2).Value = reader.Item(6).ToString
+                DataGridView1.Rows(come).Cells(2).Value = reader.Item(8).ToString
                 DataGridView1.Rows(come).Cells(3).Value = reader.Item(2).ToString
                 ' The text is converted to Double using the current culture, so the database value
                 ' must use that culture's decimal separator.
-                TOT = reader.Item(8).ToString
-                Dim CCC As Double = reader.Item(8).ToString
+                TOT = reader.Item(9).ToString
+                Dim CCC As Double = reader.Item(9).ToString
                 DataGridView1.Rows(come).Cells(4).Value = (Math.Round(TOT, 2, MidpointRounding.AwayFromZero))
                 ' Column 5 is quantity times unit price, before discount and VAT.
-                TOT = reader.Item(4) * reader.Item(8)
+                TOT = reader.Item(4) * reader.Item(9)
                 DataGridView1.Rows(come).Cells(5).Value = (Math.Round(TOT, 2, MidpointRounding.AwayFromZero))
                 ' Item(6) is a fraction shown as a percent, so 0.22 is displayed as 22. EMagazzino
                 ' keeps the fraction for the line total below.

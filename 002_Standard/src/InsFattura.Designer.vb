@@ -806,9 +806,9 @@ Partial Class InsFattura
         '
         'Button12
         '
-        Me.Button12.Location = New System.Drawing.Point(502, 463)
+        Me.Button12.Location = New System.Drawing.Point(600, 437)
         Me.Button12.Name = "Button12"
-        Me.Button12.Size = New System.Drawing.Size(169, 23)
+        Me.Button12.Size = New System.Drawing.Size(110, 23)
         Me.Button12.TabIndex = 904
         Me.Button12.Text = "Split payment"
         Me.Button12.UseVisualStyleBackColor = True

@@ -53,7 +53,7 @@ Partial Public Class ModFattura
     End Sub
 
 
-    Private Sub ModFattura_Shown(sender As Object, e As EventArgs)
+    Private Sub ModFattura_Shown(sender As Object, e As EventArgs) Handles Me.Shown
         Call RiempiTipoDiSpesa()
     End Sub
 

@@ -190,9 +190,9 @@ Partial Public Class ModFattura
         comando_5.Parameters.AddWithValue("@Fattura", FATTURA_REF)
         adattatore_2 = CType(comando_5.ExecuteScalar(), OleDbDataAdapter)
 
-        ' CLIENTE is indexed by the selected position in ComboBox1. That position must be inside
+        ' CLIENTE is indexed by the selected position in ComboBox8. That position must be inside
         ' CLIENTE's bounds, and no selection gives -1.
-        comando1 = "SELECT count(*) FROM Anagrafica WHERE ID=" & CLIENTE(ComboBox1.SelectedIndex) & ""
+        comando1 = "SELECT count(*) FROM Anagrafica WHERE ID=" & CLIENTE(ComboBox8.SelectedIndex) & ""
         xcomando_2 = New OleDbCommand(comando1, objConnection)
         ' This reader stays open until near the end of the method. It is read only for the count
         ' on the next condition.
@@ -205,7 +205,7 @@ Partial Public Class ModFattura
         If réponse1_4.Item(0) = 1 And CheckBox2.Checked = True Then
             ' CONSIDERA I DATI DERIVANTI DALLA SCHEDA CLIENTE
 
-            comando1 = "SELECT * FROM Anagrafica WHERE ID=" & CLIENTE(ComboBox1.SelectedIndex) & ""
+            comando1 = "SELECT * FROM Anagrafica WHERE ID=" & CLIENTE(ComboBox8.SelectedIndex) & ""
             xcomando = New OleDbCommand(comando1, objConnection)
             réponse1_5 = xcomando.ExecuteReader
             réponse1_5.Read()

@@ -367,12 +367,12 @@ errore:
             objReader4 = objCommand4.ExecuteReader()
             objReader4.Read()
             ' The text built here must match an entry in ComboBox8 exactly to select it:
-            ' "RagSociale (Nome Cognome)" when both names exist, "Nome Cognome" when only the
+            ' "RagSociale (Cognome Nome)" when both names exist, "Cognome Nome" when only the
             ' surname exists, otherwise RagSociale alone.
             If Not objReader4.Item(0).ToString = "" And Not objReader4.Item(1).ToString = "" Then
-                Me.ComboBox8.SelectedItem = objReader4.Item(0).ToString & " (" & objReader4.Item(2).ToString & " " & objReader4.Item(1).ToString & ")"
+                Me.ComboBox8.SelectedItem = objReader4.Item(0).ToString & " (" & objReader4.Item(1).ToString & " " & objReader4.Item(2).ToString & ")"
             ElseIf objReader4.Item(0).ToString = "" And Not objReader4.Item(1).ToString = "" Then
-                ComboBox8.SelectedItem = objReader4.Item(2).ToString & " " & objReader4.Item(1).ToString
+                ComboBox8.SelectedItem = objReader4.Item(1).ToString & " " & objReader4.Item(2).ToString
             Else
                 ComboBox8.SelectedItem = objReader4.Item(0).ToString
             End If

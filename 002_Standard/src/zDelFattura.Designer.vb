@@ -22,6 +22,7 @@ Partial Class zDelFattura
     'Non modificarla nell'editor del codice.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(zDelFattura))
         Me.TextBox23 = New System.Windows.Forms.TextBox
         Me.Label31 = New System.Windows.Forms.Label
         Me.Label22 = New System.Windows.Forms.Label
@@ -738,34 +739,37 @@ Partial Class zDelFattura
         'Label33
         '
         Me.Label33.AutoSize = True
-        Me.Label33.Location = New System.Drawing.Point(12, 624)
+        Me.Label33.Location = New System.Drawing.Point(497, 14)
         Me.Label33.Name = "Label33"
         Me.Label33.TabIndex = 900
-        Me.Label33.Text = "Label33"
+        Me.Label33.Text = "Serie"
+        Me.Label33.Size = New System.Drawing.Size(33, 13)
         '
         'ComboBox10
         '
-        Me.ComboBox10.Location = New System.Drawing.Point(162, 624)
+        Me.ComboBox10.Location = New System.Drawing.Point(530, 11)
         Me.ComboBox10.Name = "ComboBox10"
-        Me.ComboBox10.Size = New System.Drawing.Size(140, 21)
+        Me.ComboBox10.Size = New System.Drawing.Size(50, 21)
         Me.ComboBox10.TabIndex = 901
         '
         'CheckBox4
         '
         Me.CheckBox4.AutoSize = True
-        Me.CheckBox4.Location = New System.Drawing.Point(312, 624)
+        Me.CheckBox4.Location = New System.Drawing.Point(266, 440)
         Me.CheckBox4.Name = "CheckBox4"
         Me.CheckBox4.TabIndex = 902
-        Me.CheckBox4.Text = "CheckBox4"
+        Me.CheckBox4.Text = "IVA per cassa"
+        Me.CheckBox4.Size = New System.Drawing.Size(100, 17)
         Me.CheckBox4.UseVisualStyleBackColor = True
         '
         'CheckBox5
         '
         Me.CheckBox5.AutoSize = True
-        Me.CheckBox5.Location = New System.Drawing.Point(462, 624)
+        Me.CheckBox5.Location = New System.Drawing.Point(457, 440)
         Me.CheckBox5.Name = "CheckBox5"
         Me.CheckBox5.TabIndex = 903
-        Me.CheckBox5.Text = "CheckBox5"
+        Me.CheckBox5.Text = "Marchio CE"
+        Me.CheckBox5.Size = New System.Drawing.Size(85, 17)
         Me.CheckBox5.UseVisualStyleBackColor = True
         '
         'PictureBox4
@@ -774,6 +778,7 @@ Partial Class zDelFattura
         Me.PictureBox4.Name = "PictureBox4"
         Me.PictureBox4.Size = New System.Drawing.Size(32, 32)
         Me.PictureBox4.TabIndex = 904
+        Me.PictureBox4.Visible = False
         Me.PictureBox4.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         '
         'PictureBox5
@@ -782,6 +787,7 @@ Partial Class zDelFattura
         Me.PictureBox5.Name = "PictureBox5"
         Me.PictureBox5.Size = New System.Drawing.Size(32, 32)
         Me.PictureBox5.TabIndex = 905
+        Me.PictureBox5.Visible = False
         Me.PictureBox5.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         '
         'PictureBox6
@@ -790,14 +796,17 @@ Partial Class zDelFattura
         Me.PictureBox6.Name = "PictureBox6"
         Me.PictureBox6.Size = New System.Drawing.Size(32, 32)
         Me.PictureBox6.TabIndex = 906
+        Me.PictureBox6.Visible = False
         Me.PictureBox6.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         '
         'PictureBox7
         '
         Me.PictureBox7.Location = New System.Drawing.Point(162, 664)
+        Me.PictureBox7.Image = CType(resources.GetObject("PictureBox7.Image"), System.Drawing.Image)
         Me.PictureBox7.Name = "PictureBox7"
         Me.PictureBox7.Size = New System.Drawing.Size(32, 32)
         Me.PictureBox7.TabIndex = 907
+        Me.PictureBox7.Visible = False
         Me.PictureBox7.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         '
         'Column16
@@ -805,6 +814,7 @@ Partial Class zDelFattura
         Me.Column16.HeaderText = "Column16"
         Me.Column16.Name = "Column16"
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.ClientSize = New System.Drawing.Size(990, 620)
         Me.AutoScroll = True
         Me.Controls.Add(Me.PictureBox6)
         Me.Controls.Add(Me.PictureBox5)

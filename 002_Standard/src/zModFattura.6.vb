@@ -192,7 +192,7 @@ Partial Public Class zModFattura
 
         Dim objcmdAnagrafica As MySqlCommand
         Dim drAnagrafica As MySqlDataReader
-        query = "SELECT count(*) FROM Anagrafica WHERE ID=" & CLIENTE(ComboBox1.SelectedIndex) & ""
+        query = "SELECT count(*) FROM Anagrafica WHERE ID=" & CLIENTE(ComboBox8.SelectedIndex) & ""
         objcmdAnagrafica = New MySqlCommand(query, objConnection)
         drAnagrafica = objcmdAnagrafica.ExecuteReader
         drAnagrafica.Read()
@@ -203,7 +203,7 @@ Partial Public Class zModFattura
         If htefases = 1 And CheckBox2.Checked = True Then
             Dim objcmdP4 As MySqlCommand
             Dim drP4 As MySqlDataReader
-            query = "SELECT * FROM Anagrafica WHERE ID=" & CLIENTE(ComboBox1.SelectedIndex) & ""
+            query = "SELECT * FROM Anagrafica WHERE ID=" & CLIENTE(ComboBox8.SelectedIndex) & ""
             objcmdP4 = New MySqlCommand(query, objConnection)
             drP4 = objcmdP4.ExecuteReader
             drP4.Read()

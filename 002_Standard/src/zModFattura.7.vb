@@ -305,15 +305,15 @@ ERRORE:
             objReaderC = objCommandC.ExecuteReader
             objReaderC.Read()
 
-            ' The text must match a ComboBox8 entry exactly. The formats are "RagSociale (Nome
-            ' Cognome)", "Nome Cognome", or RagSociale alone.
+            ' The text must match a ComboBox8 entry exactly. The formats are "RagSociale (Cognome
+            ' Nome)", "Cognome Nome", or RagSociale alone.
             If objReaderC(0).ToString <> "" And objReaderC(1).ToString <> "" Then
 
-                ComboBox8.SelectedItem = objReaderC(0).ToString & " (" & objReaderC(2).ToString & " " & objReaderC(1).ToString & ")"
+                ComboBox8.SelectedItem = objReaderC(0).ToString & " (" & objReaderC(1).ToString & " " & objReaderC(2).ToString & ")"
 
             ElseIf objReaderC(0).ToString = "" And objReaderC(1).ToString <> "" Then
 
-                ComboBox8.SelectedItem = objReaderC(2).ToString & " " & objReaderC(1).ToString
+                ComboBox8.SelectedItem = objReaderC(1).ToString & " " & objReaderC(2).ToString
 
             Else
 

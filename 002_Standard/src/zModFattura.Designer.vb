@@ -22,6 +22,7 @@ Partial Class zModFattura
     'Non modificarla nell'editor del codice.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(zModFattura))
         Me.CheckBox4 = New System.Windows.Forms.CheckBox
         Me.Button2 = New System.Windows.Forms.Button
         Me.Button4 = New System.Windows.Forms.Button
@@ -140,11 +141,11 @@ Partial Class zModFattura
         CType(Me.PictureBox1, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.DataGridView1, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.CheckBox4.AutoSize = True
-        Me.CheckBox4.Location = New System.Drawing.Point(168, 54)
+        Me.CheckBox4.Location = New System.Drawing.Point(268, 443)
         Me.CheckBox4.Name = "CheckBox4"
-        Me.CheckBox4.Size = New System.Drawing.Size(94, 17)
+        Me.CheckBox4.Size = New System.Drawing.Size(100, 17)
         Me.CheckBox4.TabIndex = 646
-        Me.CheckBox4.Text = "Da Anagrafica"
+        Me.CheckBox4.Text = "IVA per cassa"
         Me.CheckBox4.UseVisualStyleBackColor = True
         Me.Button2.BackColor = System.Drawing.Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer))
         Me.Button2.Location = New System.Drawing.Point(754, 480)
@@ -161,52 +162,48 @@ Partial Class zModFattura
         Me.Button4.TabIndex = 644
         Me.Button4.Text = "Ricava iva"
         Me.Button4.UseVisualStyleBackColor = True
-        Me.TextBox1.Location = New System.Drawing.Point(550, 8)
+        Me.TextBox1.Location = New System.Drawing.Point(504, 8)
         Me.TextBox1.Name = "TextBox1"
         Me.TextBox1.Size = New System.Drawing.Size(30, 20)
         Me.TextBox1.TabIndex = 643
-        Me.TextBox1.Visible = False
         Me.Label32.AutoSize = True
-        Me.Label32.Location = New System.Drawing.Point(506, 11)
+        Me.Label32.Location = New System.Drawing.Point(460, 11)
         Me.Label32.Name = "Label32"
-        Me.Label32.Size = New System.Drawing.Size(38, 13)
+        Me.Label32.Size = New System.Drawing.Size(40, 13)
         Me.Label32.TabIndex = 642
         Me.Label32.Text = "Giorno"
-        Me.Label32.Visible = False
         Me.CheckBox3.AutoSize = True
-        Me.CheckBox3.Location = New System.Drawing.Point(268, 443)
+        Me.CheckBox3.Location = New System.Drawing.Point(268, 420)
         Me.CheckBox3.Name = "CheckBox3"
-        Me.CheckBox3.Size = New System.Drawing.Size(128, 17)
+        Me.CheckBox3.Size = New System.Drawing.Size(150, 17)
         Me.CheckBox3.TabIndex = 641
-        Me.CheckBox3.Text = "Prezzi dettaglio (totali)"
+        Me.CheckBox3.Text = "Stampa ""Via"" nell'indirizzo"
         Me.CheckBox3.UseVisualStyleBackColor = True
-        Me.CheckBox3.Visible = False
         Me.CheckBox2.AutoSize = True
-        Me.CheckBox2.Location = New System.Drawing.Point(268, 420)
+        Me.CheckBox2.Location = New System.Drawing.Point(168, 54)
         Me.CheckBox2.Name = "CheckBox2"
-        Me.CheckBox2.Size = New System.Drawing.Size(138, 17)
+        Me.CheckBox2.Size = New System.Drawing.Size(94, 17)
         Me.CheckBox2.TabIndex = 640
-        Me.CheckBox2.Text = "Prezzi dettaglio (parziali)"
+        Me.CheckBox2.Text = "Da Anagrafica"
         Me.CheckBox2.UseVisualStyleBackColor = True
-        Me.CheckBox2.Visible = False
         Me.ComboBox9.FormattingEnabled = True
-        Me.ComboBox9.Location = New System.Drawing.Point(215, 8)
+        Me.ComboBox9.Location = New System.Drawing.Point(162, 8)
         Me.ComboBox9.Name = "ComboBox9"
-        Me.ComboBox9.Size = New System.Drawing.Size(111, 21)
+        Me.ComboBox9.Size = New System.Drawing.Size(80, 21)
         Me.ComboBox9.TabIndex = 635
         Me.Label1.AutoSize = True
-        Me.Label1.Location = New System.Drawing.Point(341, 11)
+        Me.Label1.Location = New System.Drawing.Point(250, 11)
         Me.Label1.Name = "Label1"
         Me.Label1.Size = New System.Drawing.Size(44, 13)
         Me.Label1.TabIndex = 639
         Me.Label1.Text = "Numero"
         Me.ComboBox7.FormattingEnabled = True
-        Me.ComboBox7.Location = New System.Drawing.Point(393, 8)
+        Me.ComboBox7.Location = New System.Drawing.Point(298, 8)
         Me.ComboBox7.Name = "ComboBox7"
-        Me.ComboBox7.Size = New System.Drawing.Size(107, 21)
+        Me.ComboBox7.Size = New System.Drawing.Size(70, 21)
         Me.ComboBox7.TabIndex = 636
         Me.Label2.AutoSize = True
-        Me.Label2.Location = New System.Drawing.Point(178, 11)
+        Me.Label2.Location = New System.Drawing.Point(127, 11)
         Me.Label2.Name = "Label2"
         Me.Label2.Size = New System.Drawing.Size(33, 13)
         Me.Label2.TabIndex = 638
@@ -292,7 +289,7 @@ Partial Class zModFattura
         Me.Button6.Name = "Button6"
         Me.Button6.Size = New System.Drawing.Size(99, 36)
         Me.Button6.TabIndex = 625
-        Me.Button6.Text = "REVISIONE FATTURA"
+        Me.Button6.Text = "MODIFICA FATTURA"
         Me.Button6.UseVisualStyleBackColor = False
         Me.Button5.Enabled = False
         Me.Button5.Location = New System.Drawing.Point(754, 505)
@@ -389,15 +386,15 @@ Partial Class zModFattura
         Me.TextBox23.Location = New System.Drawing.Point(581, 408)
         Me.TextBox23.MaxLength = 4
         Me.TextBox23.Name = "TextBox23"
-        Me.TextBox23.Size = New System.Drawing.Size(37, 20)
+        Me.TextBox23.Size = New System.Drawing.Size(90, 20)
         Me.TextBox23.TabIndex = 610
-        Me.TextBox23.Text = "30"
+        Me.TextBox23.Text = ""
         Me.Label30.AutoSize = True
         Me.Label30.Location = New System.Drawing.Point(502, 411)
         Me.Label30.Name = "Label30"
-        Me.Label30.Size = New System.Drawing.Size(84, 13)
+        Me.Label30.Size = New System.Drawing.Size(75, 13)
         Me.Label30.TabIndex = 609
-        Me.Label30.Text = "Validità (giorni) : "
+        Me.Label30.Text = "N° scontrino :"
         Me.Label28.AutoSize = True
         Me.Label28.BackColor = System.Drawing.SystemColors.ControlDark
         Me.Label28.Location = New System.Drawing.Point(13, 393)
@@ -697,7 +694,7 @@ Partial Class zModFattura
         Me.ComboBox1.FormattingEnabled = True
         Me.ComboBox1.Location = New System.Drawing.Point(49, 8)
         Me.ComboBox1.Name = "ComboBox1"
-        Me.ComboBox1.Size = New System.Drawing.Size(113, 21)
+        Me.ComboBox1.Size = New System.Drawing.Size(70, 21)
         Me.ComboBox1.TabIndex = 564
         Me.PictureBox1.BackColor = System.Drawing.SystemColors.ControlDarkDark
         Me.PictureBox1.Location = New System.Drawing.Point(10, 79)
@@ -769,34 +766,36 @@ Partial Class zModFattura
         'Label33
         '
         Me.Label33.AutoSize = True
-        Me.Label33.Location = New System.Drawing.Point(12, 636)
+        Me.Label33.Location = New System.Drawing.Point(376, 11)
         Me.Label33.Name = "Label33"
         Me.Label33.TabIndex = 900
-        Me.Label33.Text = "Label33"
+        Me.Label33.Text = "Serie"
+        Me.Label33.Size = New System.Drawing.Size(33, 13)
         '
         'ComboBox10
         '
-        Me.ComboBox10.Location = New System.Drawing.Point(162, 636)
+        Me.ComboBox10.Location = New System.Drawing.Point(410, 8)
         Me.ComboBox10.Name = "ComboBox10"
-        Me.ComboBox10.Size = New System.Drawing.Size(140, 21)
+        Me.ComboBox10.Size = New System.Drawing.Size(40, 21)
         Me.ComboBox10.TabIndex = 901
         '
         'CheckBox5
         '
         Me.CheckBox5.AutoSize = True
-        Me.CheckBox5.Location = New System.Drawing.Point(312, 636)
+        Me.CheckBox5.Location = New System.Drawing.Point(502, 440)
         Me.CheckBox5.Name = "CheckBox5"
         Me.CheckBox5.TabIndex = 902
-        Me.CheckBox5.Text = "CheckBox5"
+        Me.CheckBox5.Text = "Marchio CE"
+        Me.CheckBox5.Size = New System.Drawing.Size(85, 17)
         Me.CheckBox5.UseVisualStyleBackColor = True
         '
         'Button12
         '
-        Me.Button12.Location = New System.Drawing.Point(462, 636)
+        Me.Button12.Location = New System.Drawing.Point(600, 437)
         Me.Button12.Name = "Button12"
-        Me.Button12.Size = New System.Drawing.Size(140, 23)
+        Me.Button12.Size = New System.Drawing.Size(110, 23)
         Me.Button12.TabIndex = 903
-        Me.Button12.Text = "Button12"
+        Me.Button12.Text = "Split payment"
         Me.Button12.UseVisualStyleBackColor = True
         '
         'PictureBox4
@@ -805,6 +804,7 @@ Partial Class zModFattura
         Me.PictureBox4.Name = "PictureBox4"
         Me.PictureBox4.Size = New System.Drawing.Size(32, 32)
         Me.PictureBox4.TabIndex = 904
+        Me.PictureBox4.Visible = False
         Me.PictureBox4.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         '
         'PictureBox5
@@ -813,6 +813,7 @@ Partial Class zModFattura
         Me.PictureBox5.Name = "PictureBox5"
         Me.PictureBox5.Size = New System.Drawing.Size(32, 32)
         Me.PictureBox5.TabIndex = 905
+        Me.PictureBox5.Visible = False
         Me.PictureBox5.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         '
         'PictureBox6
@@ -821,16 +822,20 @@ Partial Class zModFattura
         Me.PictureBox6.Name = "PictureBox6"
         Me.PictureBox6.Size = New System.Drawing.Size(32, 32)
         Me.PictureBox6.TabIndex = 906
+        Me.PictureBox6.Visible = False
         Me.PictureBox6.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         '
         'PictureBox7
         '
         Me.PictureBox7.Location = New System.Drawing.Point(162, 676)
+        Me.PictureBox7.Image = CType(resources.GetObject("PictureBox7.Image"), System.Drawing.Image)
         Me.PictureBox7.Name = "PictureBox7"
         Me.PictureBox7.Size = New System.Drawing.Size(32, 32)
         Me.PictureBox7.TabIndex = 907
+        Me.PictureBox7.Visible = False
         Me.PictureBox7.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.ClientSize = New System.Drawing.Size(990, 632)
         Me.AutoScroll = True
         Me.Controls.Add(Me.PictureBox6)
         Me.Controls.Add(Me.PictureBox5)
