@@ -100,6 +100,45 @@ Public Class Documenti
         Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
     End Sub
 
+    <Test>
+    Public Sub ListaDDTMostraIlDocumentoEGeneraLaFattura()
+        ListaDDT(False)
+    End Sub
+
+    <Test>
+    Public Sub zListaDDTMostraIlDocumentoEGeneraLaFattura()
+        ListaDDT(True)
+    End Sub
+
+    Private Shared Sub ListaDDT(ByVal remota As Boolean)
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Inizia(messaggi, remota)
+        Try
+            Emetti(principale, "EmettiToolStripMenuItem", If(remota, "zInsDDT", "InsDDT"))
+            messaggi.Clear()
+            Premi(principale, "ListaToolStripMenuItem")
+            Dim lista As Form = Modulo(If(remota, "zVisualDDT", "VisualDDT"))
+            Dim griglia As DataGridView = Casella(lista, "DataGridView4")
+            Assert.AreEqual(1, griglia.RowCount)
+            Assert.AreEqual(Now.Year & "|1|Bianchi Mario", String.Join("|", griglia.Rows(0).Cells(0).Value, griglia.Rows(0).Cells(3).Value, griglia.Rows(0).Cells(4).Value))
+            Clicca(griglia, 0)
+            Assert.AreEqual("Bianchi", Casella(lista, "TextBox19").Text)
+            Assert.AreEqual(2, CType(Casella(lista, "DataGridView1"), DataGridView).RowCount)
+            Clic(lista, "Button2")
+            Dim fattura As Form = Modulo(If(remota, "zInsFattura", "InsFattura"))
+            Assert.IsTrue(fattura.Visible)
+            Assert.AreEqual("Bianchi", Casella(fattura, "TextBox19").Text)
+            Dim righe As DataGridView = Casella(fattura, "DataGridView1")
+            Assert.AreEqual("Montatura|Astuccio", String.Join("|", righe.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells(3).Value)))
+            StringAssert.StartsWith("Dati trasportati da DDT a FATTURA.", messaggi.Last())
+        Finally
+            Esci(principale)
+        End Try
+        ' The invoice form's own start is its area's; the list logs nothing.
+        Dim registro As String = Path.Combine(Application.StartupPath, "Error.log")
+        Assert.IsFalse(File.Exists(registro) AndAlso File.ReadAllText(registro).Contains("in Form " & If(remota, "zVisualDDT", "VisualDDT") & " "), "Error.log")
+    End Sub
+
     ' The program started and logged in (Accedi), switched to MariaDB where remota, with the data of
     ' Anagrafiche on the storage in use; the messages shown so far are dropped.
     Private Shared Function Inizia(ByVal messaggi As List(Of String), ByVal remota As Boolean) As Form
@@ -159,7 +198,7 @@ Public Class Documenti
         Dim sql As String = "INSERT INTO Fornitori (RagioneSociale,Cognome,Nome,ResCitta,Mail1) VALUES ('Lenti Srl','Bianchi','Mario','Roma','ordini@lenti.example'),('','Verdi','Luigi','Milano','');" &
                "INSERT INTO Anagrafica (RagioneSociale,Cognome,Nome) VALUES ('','Rossi','Anna'),('','Neri','Paolo');" &
                "INSERT INTO Misura (Nome) VALUES ('Pz'); INSERT INTO Pagamento (Nome) VALUES ('Contanti');" &
-               String.Concat({"DatiDDT", "DatiPreventivi", "DatiOrdinazione"}.Select(Function(t) "INSERT INTO " & t & " VALUES (0,'Ottica Prova','Via Roma','1','00100','Roma','Italia','01234567890','','','');"))
+               String.Concat({"DatiDDT", "DatiPreventivi", "DatiOrdinazione", "DatiFatture"}.Select(Function(t) "INSERT INTO " & t & " (ID,Nome,Via,N,CAP,Citta,Stato,Piva,CF,Reg,Logo) VALUES (0,'Ottica Prova','Via Roma','1','00100','Roma','Italia','01234567890','','','');"))
         Leggi(remota, sql)
     End Sub
 
@@ -172,6 +211,12 @@ Public Class Documenti
         Else
             GetType(ComboBox).GetMethod("OnSelectedIndexChanged", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(combo, {EventArgs.Empty})
         End If
+    End Sub
+
+    ' A row of the grid clicked with the left button, as the user clicks it.
+    Private Shared Sub Clicca(ByVal griglia As DataGridView, ByVal riga As Integer)
+        griglia.CurrentCell = griglia.Rows(riga).Cells(0)
+        GetType(Control).GetMethod("OnMouseClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(griglia, {New MouseEventArgs(MouseButtons.Left, 1, 10, 10, 0)})
     End Sub
 
     ' A button of the form pressed.

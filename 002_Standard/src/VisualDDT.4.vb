@@ -15,12 +15,12 @@ Partial Public Class VisualDDT
     Friend WithEvents ComboBox3 As System.Windows.Forms.ComboBox
     Friend WithEvents TextBox14 As System.Windows.Forms.TextBox
 
-    Private Sub ComboBox2_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub ComboBox2_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles ComboBox2.KeyPress
         ' Discarding every key means the unit can only be picked from the list, not typed.
         e.Handled = True
     End Sub
 
-    Private Sub ComboBox1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub ComboBox1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles ComboBox1.KeyPress
         ' Discarding every key means the customer can only be picked from the list.
         e.Handled = True
     End Sub
@@ -265,7 +265,7 @@ errHandler:
         End If
     End Sub
 
-    Private Sub ComboBox2_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ComboBox2_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox2.SelectedIndexChanged
         On Error Resume Next
         Dim prezzo As Double = TextBox14.Text
         Dim totale As Double = TextBox12.Text

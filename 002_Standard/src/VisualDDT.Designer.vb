@@ -857,7 +857,7 @@ Partial Class VisualDDT
         Me.Label37.Location = New System.Drawing.Point(12, 747)
         Me.Label37.Name = "Label37"
         Me.Label37.TabIndex = 900
-        Me.Label37.Text = "Label37"
+        Me.Label37.Text = "Numerazione"
         '
         'ComboBox11
         '
@@ -867,6 +867,7 @@ Partial Class VisualDDT
         Me.ComboBox11.TabIndex = 901
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.AutoScroll = True
+        Me.ClientSize = New System.Drawing.Size(983, 780)
         Me.Controls.Add(Me.Label37)
         Me.Controls.Add(Me.ComboBox11)
         Me.Controls.Add(Me.TextBox24)

@@ -105,10 +105,10 @@ errorhandler:
         If objConnection.State = ConnectionState.Closed Then
             objConnection.Open()
         End If
+        Dim rc As MySqlDataReader = Nothing
         Try
             Dim sqlstringc As Object = "SELECT iva1,iva2,iva3,iva4 FROM IvaFatture WHERE IDfattura=" & IDF & ""
             Dim comandoc As MySqlCommand = New MySqlCommand(sqlstringc, objConnection)
-            Dim rc As MySqlDataReader
             rc = comandoc.ExecuteReader()
             rc.Read()
 
@@ -122,6 +122,8 @@ errorhandler:
             riempiiva(rc(0), rc(1), rc(2), rc(3))
             rc.Close()
         Catch ex As Exception
+            ' A note with no rates of its own leaves its reader open, and the connection takes one.
+            If rc IsNot Nothing Then rc.Close()
             DataGridView2.Rows(0).Cells(1).Value = FIVA1 & "%"
             DataGridView2.Rows(1).Cells(1).Value = FIVA2 & "%"
             DataGridView2.Rows(2).Cells(1).Value = FIVA3 & "%"
