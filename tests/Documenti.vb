@@ -31,7 +31,7 @@ Public Class Documenti
         Finally
             Esci(principale)
         End Try
-        Assert.AreEqual("1|" & Now.Year & "|XXX|Riparazione", Leggi(remota, "SELECT Numero,Anno,Pagamento,nota01 FROM DDT"))
+        Assert.AreEqual("1|" & Now.Year & "|Contanti|Riparazione", Leggi(remota, "SELECT Numero,Anno,Pagamento,nota01 FROM DDT"))
         Assert.AreEqual("Lenti Srl|Bianchi|Mario|Roma", Leggi(remota, "SELECT RagSociale,Cognome,Nome,Città FROM ClienteDDT"))
         Assert.AreEqual("Montatura|2|50|0" & vbLf & "Astuccio|1|5|0", Leggi(remota, "SELECT Descrizione,Quantità,PrezzoUni,CAST(ROUND(AliquotaIVA*100) AS INTEGER) FROM ContenutoDDT ORDER BY ID"))
         Assert.AreEqual(2, Pdf(cartella, 2).Length)
@@ -139,6 +139,34 @@ Public Class Documenti
         Assert.IsFalse(File.Exists(registro) AndAlso File.ReadAllText(registro).Contains("in Form " & If(remota, "zVisualDDT", "VisualDDT") & " "), "Error.log")
     End Sub
 
+    <Test>
+    Public Sub NuovoPreventivoScriveIlDocumentoEStampaDueCopie()
+        NuovoPreventivo(False)
+    End Sub
+
+    <Test>
+    Public Sub zNuovoPreventivoScriveIlDocumentoSuMariaDB()
+        NuovoPreventivo(True)
+    End Sub
+
+    Private Shared Sub NuovoPreventivo(ByVal remota As Boolean)
+        Dim cartella As String = Stampante()
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Inizia(messaggi, remota)
+        Try
+            Dim preventivo As Form = Emetti(principale, "ToolStripMenuItem42", If(remota, "zInsPreventivo", "InsPreventivo"), "Rossi")
+            Assert.AreEqual({"Preventivo emesso", "Si desidera stampare 2 copie del preventivo appena emesso?"}, messaggi.ToArray())
+            Assert.AreEqual("2", Casella(preventivo, "TextBox1").Text)
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual("1|" & Now.Year, Leggi(remota, "SELECT Numero,Anno FROM Preventivi"))
+        Assert.AreEqual("Rossi|Anna", Leggi(remota, "SELECT Cognome,Nome FROM ClientePreventivo"))
+        Assert.AreEqual("Montatura|2|50|22" & vbLf & "Astuccio|1|5|4", Leggi(remota, "SELECT Descrizione,Quantità,PrezzoUni,CAST(ROUND(AliquotaIVA*100) AS INTEGER) FROM ContenutoPreventivo ORDER BY ID"))
+        Assert.AreEqual(2, Pdf(cartella, 2).Length)
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+    End Sub
+
     ' The program started and logged in (Accedi), switched to MariaDB where remota, with the data of
     ' Anagrafiche on the storage in use; the messages shown so far are dropped.
     Private Shared Function Inizia(ByVal messaggi As List(Of String), ByVal remota As Boolean) As Form
@@ -160,15 +188,17 @@ Public Class Documenti
     End Function
 
     ' A document emitted through the Ins form that the menu item voce opens: the second name of its
-    ' list, two rows (2 Montatura at 50,00 and 20%, 1 Astuccio at 5,00 exempt), the reason
+    ' list (whose surname is cognome), the first payment, two rows (2 Montatura at 50,00 and 22%, 1 Astuccio at 5,00 and
+    ' 4%, where the form shows the VAT), the reason
     ' "Riparazione", then EMETTI (Button6). The form is returned.
-    Private Shared Function Emetti(ByVal principale As Form, ByVal voce As String, ByVal nome As String) As Form
+    Private Shared Function Emetti(ByVal principale As Form, ByVal voce As String, ByVal nome As String, Optional ByVal cognome As String = "Bianchi") As Form
         Premi(principale, voce)
         Dim documento As Form = Modulo(nome)
         Scegli(documento, "ComboBox1", 1)
-        Assert.AreEqual("Bianchi", Casella(documento, "TextBox19").Text)
-        Riga(documento, "2", "Montatura", "50,00", "20")
-        Riga(documento, "1", "Astuccio", "5,00", "Esente")
+        Assert.AreEqual(cognome, Casella(documento, "TextBox19").Text)
+        Scegli(documento, "ComboBox4", 0)
+        Riga(documento, "2", "Montatura", "50,00", "22")
+        Riga(documento, "1", "Astuccio", "5,00", "4")
         Casella(documento, "TextBox23").Text = "Riparazione"
         Clic(documento, "Button6")
         Return documento

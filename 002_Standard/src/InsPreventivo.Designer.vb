@@ -22,19 +22,13 @@ Partial Class InsPreventivo
     'Non modificarla nell'editor del codice.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
-        Me.CheckBox4 = New System.Windows.Forms.CheckBox
         Me.Button2 = New System.Windows.Forms.Button
         Me.Button4 = New System.Windows.Forms.Button
         Me.TextBox1 = New System.Windows.Forms.TextBox
-        Me.Label32 = New System.Windows.Forms.Label
         Me.CheckBox3 = New System.Windows.Forms.CheckBox
         Me.CheckBox2 = New System.Windows.Forms.CheckBox
-        Me.ComboBox9 = New System.Windows.Forms.ComboBox
         Me.Label1 = New System.Windows.Forms.Label
-        Me.ComboBox7 = New System.Windows.Forms.ComboBox
         Me.Label2 = New System.Windows.Forms.Label
-        Me.Label31 = New System.Windows.Forms.Label
-        Me.ComboBox8 = New System.Windows.Forms.ComboBox
         Me.Label18 = New System.Windows.Forms.Label
         Me.TextBox13 = New System.Windows.Forms.TextBox
         Me.Label17 = New System.Windows.Forms.Label
@@ -133,21 +127,13 @@ Partial Class InsPreventivo
         CType(Me.DataGridView2, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.PictureBox1, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.DataGridView1, System.ComponentModel.ISupportInitialize).BeginInit()
-        Me.CheckBox4.AutoSize = True
-        Me.CheckBox4.Location = New System.Drawing.Point(168, 54)
-        Me.CheckBox4.Name = "CheckBox4"
-        Me.CheckBox4.Size = New System.Drawing.Size(94, 17)
-        Me.CheckBox4.TabIndex = 646
-        Me.CheckBox4.Text = "Da Anagrafica"
-        Me.CheckBox4.UseVisualStyleBackColor = True
         Me.Button2.BackColor = System.Drawing.Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer))
-        Me.Button2.Location = New System.Drawing.Point(754, 480)
+        Me.Button2.Location = New System.Drawing.Point(878, 540)
         Me.Button2.Name = "Button2"
-        Me.Button2.Size = New System.Drawing.Size(86, 21)
+        Me.Button2.Size = New System.Drawing.Size(99, 26)
         Me.Button2.TabIndex = 645
-        Me.Button2.Text = "Modifica riga"
+        Me.Button2.Text = "IMMEDIATA"
         Me.Button2.UseVisualStyleBackColor = False
-        Me.Button2.Visible = False
         Me.Button4.Enabled = False
         Me.Button4.Location = New System.Drawing.Point(517, 536)
         Me.Button4.Name = "Button4"
@@ -155,18 +141,11 @@ Partial Class InsPreventivo
         Me.Button4.TabIndex = 644
         Me.Button4.Text = "Ricava iva"
         Me.Button4.UseVisualStyleBackColor = True
-        Me.TextBox1.Location = New System.Drawing.Point(550, 8)
+        Me.TextBox1.Location = New System.Drawing.Point(100, 8)
+        Me.TextBox1.ReadOnly = True
         Me.TextBox1.Name = "TextBox1"
-        Me.TextBox1.Size = New System.Drawing.Size(30, 20)
+        Me.TextBox1.Size = New System.Drawing.Size(54, 20)
         Me.TextBox1.TabIndex = 643
-        Me.TextBox1.Visible = False
-        Me.Label32.AutoSize = True
-        Me.Label32.Location = New System.Drawing.Point(506, 11)
-        Me.Label32.Name = "Label32"
-        Me.Label32.Size = New System.Drawing.Size(38, 13)
-        Me.Label32.TabIndex = 642
-        Me.Label32.Text = "Giorno"
-        Me.Label32.Visible = False
         Me.CheckBox3.AutoSize = True
         Me.CheckBox3.Location = New System.Drawing.Point(268, 443)
         Me.CheckBox3.Name = "CheckBox3"
@@ -183,40 +162,18 @@ Partial Class InsPreventivo
         Me.CheckBox2.Text = "Prezzi dettaglio (parziali)"
         Me.CheckBox2.UseVisualStyleBackColor = True
         Me.CheckBox2.Visible = False
-        Me.ComboBox9.FormattingEnabled = True
-        Me.ComboBox9.Location = New System.Drawing.Point(215, 8)
-        Me.ComboBox9.Name = "ComboBox9"
-        Me.ComboBox9.Size = New System.Drawing.Size(111, 21)
-        Me.ComboBox9.TabIndex = 635
         Me.Label1.AutoSize = True
-        Me.Label1.Location = New System.Drawing.Point(341, 11)
+        Me.Label1.Location = New System.Drawing.Point(13, 11)
         Me.Label1.Name = "Label1"
-        Me.Label1.Size = New System.Drawing.Size(44, 13)
+        Me.Label1.Size = New System.Drawing.Size(81, 13)
         Me.Label1.TabIndex = 639
-        Me.Label1.Text = "Numero"
-        Me.ComboBox7.FormattingEnabled = True
-        Me.ComboBox7.Location = New System.Drawing.Point(393, 8)
-        Me.ComboBox7.Name = "ComboBox7"
-        Me.ComboBox7.Size = New System.Drawing.Size(107, 21)
-        Me.ComboBox7.TabIndex = 636
+        Me.Label1.Text = "Preventivo N° :"
         Me.Label2.AutoSize = True
         Me.Label2.Location = New System.Drawing.Point(178, 11)
         Me.Label2.Name = "Label2"
         Me.Label2.Size = New System.Drawing.Size(33, 13)
         Me.Label2.TabIndex = 638
-        Me.Label2.Text = "Mese"
-        Me.Label31.AutoSize = True
-        Me.Label31.Location = New System.Drawing.Point(13, 11)
-        Me.Label31.Name = "Label31"
-        Me.Label31.Size = New System.Drawing.Size(32, 13)
-        Me.Label31.TabIndex = 637
-        Me.Label31.Text = "Anno"
-        Me.ComboBox8.Enabled = False
-        Me.ComboBox8.FormattingEnabled = True
-        Me.ComboBox8.Location = New System.Drawing.Point(10, 52)
-        Me.ComboBox8.Name = "ComboBox8"
-        Me.ComboBox8.Size = New System.Drawing.Size(152, 21)
-        Me.ComboBox8.TabIndex = 634
+        Me.Label2.Text = "Data :"
         Me.Label18.AutoSize = True
         Me.Label18.Location = New System.Drawing.Point(135, 552)
         Me.Label18.Name = "Label18"
@@ -286,7 +243,7 @@ Partial Class InsPreventivo
         Me.Button6.Name = "Button6"
         Me.Button6.Size = New System.Drawing.Size(99, 36)
         Me.Button6.TabIndex = 625
-        Me.Button6.Text = "REVISIONE PREVENTIVO"
+        Me.Button6.Text = "EMETTI PREVENTIVO"
         Me.Button6.UseVisualStyleBackColor = False
         Me.Button5.Enabled = False
         Me.Button5.Location = New System.Drawing.Point(754, 505)
@@ -689,9 +646,9 @@ Partial Class InsPreventivo
         Me.Label3.TabIndex = 565
         Me.Label3.Text = "Cliente Selezionato :"
         Me.ComboBox1.FormattingEnabled = True
-        Me.ComboBox1.Location = New System.Drawing.Point(49, 8)
+        Me.ComboBox1.Location = New System.Drawing.Point(10, 52)
         Me.ComboBox1.Name = "ComboBox1"
-        Me.ComboBox1.Size = New System.Drawing.Size(113, 21)
+        Me.ComboBox1.Size = New System.Drawing.Size(252, 21)
         Me.ComboBox1.TabIndex = 564
         Me.PictureBox1.BackColor = System.Drawing.SystemColors.ControlDarkDark
         Me.PictureBox1.Location = New System.Drawing.Point(10, 79)
@@ -762,46 +719,42 @@ Partial Class InsPreventivo
         '
         'TextBox2
         '
-        Me.TextBox2.Location = New System.Drawing.Point(12, 636)
+        Me.TextBox2.Location = New System.Drawing.Point(215, 8)
         Me.TextBox2.Name = "TextBox2"
-        Me.TextBox2.Size = New System.Drawing.Size(140, 20)
+        Me.TextBox2.Size = New System.Drawing.Size(109, 20)
         Me.TextBox2.TabIndex = 900
         '
         'Button9
         '
-        Me.Button9.Location = New System.Drawing.Point(162, 636)
+        Me.Button9.Location = New System.Drawing.Point(677, 530)
         Me.Button9.Name = "Button9"
-        Me.Button9.Size = New System.Drawing.Size(140, 23)
+        Me.Button9.Size = New System.Drawing.Size(71, 23)
         Me.Button9.TabIndex = 901
-        Me.Button9.Text = "Button9"
+        Me.Button9.Text = "Calcola %"
         Me.Button9.UseVisualStyleBackColor = True
         '
         'Button10
         '
-        Me.Button10.Location = New System.Drawing.Point(312, 636)
+        Me.Button10.Location = New System.Drawing.Point(754, 480)
+        Me.Button10.Visible = False
         Me.Button10.Name = "Button10"
-        Me.Button10.Size = New System.Drawing.Size(140, 23)
+        Me.Button10.Size = New System.Drawing.Size(86, 21)
         Me.Button10.TabIndex = 902
-        Me.Button10.Text = "Button10"
+        Me.Button10.Text = "Modifica riga"
         Me.Button10.UseVisualStyleBackColor = True
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.AutoScroll = True
+        Me.ClientSize = New System.Drawing.Size(989, 636)
         Me.Controls.Add(Me.TextBox2)
         Me.Controls.Add(Me.Button9)
         Me.Controls.Add(Me.Button10)
-        Me.Controls.Add(Me.CheckBox4)
         Me.Controls.Add(Me.Button2)
         Me.Controls.Add(Me.Button4)
         Me.Controls.Add(Me.TextBox1)
-        Me.Controls.Add(Me.Label32)
         Me.Controls.Add(Me.CheckBox3)
         Me.Controls.Add(Me.CheckBox2)
-        Me.Controls.Add(Me.ComboBox9)
         Me.Controls.Add(Me.Label1)
-        Me.Controls.Add(Me.ComboBox7)
         Me.Controls.Add(Me.Label2)
-        Me.Controls.Add(Me.Label31)
-        Me.Controls.Add(Me.ComboBox8)
         Me.Controls.Add(Me.Label18)
         Me.Controls.Add(Me.TextBox13)
         Me.Controls.Add(Me.Label17)
@@ -888,14 +841,10 @@ Partial Class InsPreventivo
     Friend WithEvents Button7 As System.Windows.Forms.Button
     Friend WithEvents Button8 As System.Windows.Forms.Button
     Friend WithEvents CheckBox1 As System.Windows.Forms.CheckBox
-    Friend WithEvents CheckBox4 As System.Windows.Forms.CheckBox
     Friend WithEvents Column9 As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents Column10 As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents Column11 As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents Column12 As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents ComboBox7 As System.Windows.Forms.ComboBox
-    Friend WithEvents ComboBox8 As System.Windows.Forms.ComboBox
-    Friend WithEvents ComboBox9 As System.Windows.Forms.ComboBox
     Friend WithEvents Label1 As System.Windows.Forms.Label
     Friend WithEvents Label2 As System.Windows.Forms.Label
     Friend WithEvents Label3 As System.Windows.Forms.Label
@@ -915,7 +864,5 @@ Partial Class InsPreventivo
     Friend WithEvents Label26 As System.Windows.Forms.Label
     Friend WithEvents Label27 As System.Windows.Forms.Label
     Friend WithEvents Label29 As System.Windows.Forms.Label
-    Friend WithEvents Label31 As System.Windows.Forms.Label
-    Friend WithEvents Label32 As System.Windows.Forms.Label
     Friend WithEvents PictureBox1 As System.Windows.Forms.PictureBox
 End Class

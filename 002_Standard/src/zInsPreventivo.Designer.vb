@@ -224,7 +224,6 @@ Partial Class zInsPreventivo
         Me.Button9.TabIndex = 586
         Me.Button9.Text = "Calcola %"
         Me.Button9.UseVisualStyleBackColor = True
-        Me.Button9.Visible = False
         Me.Label30.AutoSize = True
         Me.Label30.Location = New System.Drawing.Point(268, 420)
         Me.Label30.Name = "Label30"
@@ -252,7 +251,6 @@ Partial Class zInsPreventivo
         Me.Button4.TabIndex = 582
         Me.Button4.Text = "Ricava iva"
         Me.Button4.UseVisualStyleBackColor = True
-        Me.Button4.Visible = False
         Me.Button2.Location = New System.Drawing.Point(896, 531)
         Me.Button2.Name = "Button2"
         Me.Button2.Size = New System.Drawing.Size(75, 26)
@@ -342,7 +340,6 @@ Partial Class zInsPreventivo
         Me.ComboBox3.Name = "ComboBox3"
         Me.ComboBox3.Size = New System.Drawing.Size(58, 21)
         Me.ComboBox3.TabIndex = 563
-        Me.ComboBox3.Visible = False
         Me.Label16.AutoSize = True
         Me.Label16.BackColor = System.Drawing.SystemColors.ControlDark
         Me.Label16.Location = New System.Drawing.Point(690, 453)
@@ -350,12 +347,10 @@ Partial Class zInsPreventivo
         Me.Label16.Size = New System.Drawing.Size(56, 13)
         Me.Label16.TabIndex = 571
         Me.Label16.Text = "Sconto : €"
-        Me.Label16.Visible = False
         Me.TextBox14.Location = New System.Drawing.Point(675, 471)
         Me.TextBox14.Name = "TextBox14"
         Me.TextBox14.Size = New System.Drawing.Size(71, 20)
         Me.TextBox14.TabIndex = 564
-        Me.TextBox14.Visible = False
         Me.Label15.AutoSize = True
         Me.Label15.BackColor = System.Drawing.SystemColors.ControlDark
         Me.Label15.Location = New System.Drawing.Point(595, 453)
@@ -363,7 +358,6 @@ Partial Class zInsPreventivo
         Me.Label15.Size = New System.Drawing.Size(74, 13)
         Me.Label15.TabIndex = 570
         Me.Label15.Text = "Aliquota IVA : "
-        Me.Label15.Visible = False
         Me.Label14.AutoSize = True
         Me.Label14.BackColor = System.Drawing.SystemColors.ControlDark
         Me.Label14.Location = New System.Drawing.Point(512, 453)
@@ -419,7 +413,6 @@ Partial Class zInsPreventivo
         Me.Label25.Size = New System.Drawing.Size(24, 20)
         Me.Label25.TabIndex = 573
         Me.Label25.Text = "%"
-        Me.Label25.Visible = False
         Me.PictureBox2.BackColor = System.Drawing.SystemColors.ControlDark
         Me.PictureBox2.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
         Me.PictureBox2.Location = New System.Drawing.Point(8, 443)
@@ -785,6 +778,7 @@ Partial Class zInsPreventivo
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.AutoScroll = True
         Me.BackColor = System.Drawing.SystemColors.Control
+        Me.ClientSize = New System.Drawing.Size(987, 615)
         Me.Controls.Add(Me.Button10)
         Me.Controls.Add(Me.TextBox25)
         Me.Controls.Add(Me.Label34)
