@@ -167,6 +167,38 @@ Public Class Documenti
         Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
     End Sub
 
+    <Test>
+    Public Sub RevisionaPreventivoRiscriveClienteERighe()
+        RevisionaPreventivo(False)
+    End Sub
+
+    <Test>
+    Public Sub zRevisionaPreventivoRiscriveClienteERighe()
+        RevisionaPreventivo(True)
+    End Sub
+
+    Private Shared Sub RevisionaPreventivo(ByVal remota As Boolean)
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Inizia(messaggi, remota)
+        Try
+            Emetti(principale, "ToolStripMenuItem42", If(remota, "zInsPreventivo", "InsPreventivo"), "Rossi")
+            messaggi.Clear()
+            Premi(principale, "ToolStripMenuItem43")
+            Dim preventivo As Form = Carica(If(remota, "zModPreventivo", "ModPreventivo"))
+            Assert.AreEqual("Rossi", Casella(preventivo, "TextBox19").Text)
+            Assert.AreEqual(2, CType(Casella(preventivo, "DataGridView1"), DataGridView).RowCount)
+            Scegli(preventivo, "ComboBox8", 0)
+            Riga(preventivo, "3", "Lenti", "20,00", "22")
+            Clic(preventivo, "Button6")
+            Assert.AreEqual({"Il preventivo sarà emessa con i dati visualizzati del destinatario.", "Preventivo modificato"}, messaggi.ToArray())
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual("Neri|Paolo", Leggi(remota, "SELECT Cognome,Nome FROM ClientePreventivo"))
+        Assert.AreEqual("Montatura|2" & vbLf & "Astuccio|1" & vbLf & "Lenti|3", Leggi(remota, "SELECT Descrizione,Quantità FROM ContenutoPreventivo ORDER BY ID"))
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+    End Sub
+
     ' The program started and logged in (Accedi), switched to MariaDB where remota, with the data of
     ' Anagrafiche on the storage in use; the messages shown so far are dropped.
     Private Shared Function Inizia(ByVal messaggi As List(Of String), ByVal remota As Boolean) As Form
@@ -257,14 +289,17 @@ Public Class Documenti
     End Sub
 
     ' One row typed into the document's row boxes (quantity, description, unit price, and the VAT
-    ' where the form shows its list) with the first unit of measure, then "Inserisci riga".
+    ' and no discount where the form shows them) with the first unit of measure, then "Inserisci
+    ' riga".
     Private Shared Sub Riga(ByVal form As Form, ByVal quantita As String, ByVal descrizione As String, ByVal prezzo As String, ByVal iva As String)
         Scegli(form, "ComboBox2", 0)
         Casella(form, "TextBox10").Text = quantita
         Casella(form, "TextBox11").Text = descrizione
         Casella(form, "TextBox12").Text = prezzo
         Dim aliquote As ComboBox = Casella(form, "ComboBox3")
-        If aliquote.Visible Then aliquote.SelectedItem = iva
+        If aliquote.Visible Then aliquote.SelectedIndex = aliquote.Items.Cast(Of Object).Select(Function(v) v.ToString()).ToList().IndexOf(iva)
+        Dim sconto As TextBox = Casella(form, "TextBox14")
+        If sconto.Visible Then sconto.Text = "0,00"
         Clic(form, "Button5")
     End Sub
 

@@ -123,14 +123,14 @@ Partial Public Class ModPreventivo
 
 
         'AGGIORNO DESTINATARI-----------------------------------------
-        istruzioneSql = "SELECT count(*) FROM Anagrafica WHERE ID=" & CLIENTE(ComboBox1.SelectedIndex) & ""
+        istruzioneSql = "SELECT count(*) FROM Anagrafica WHERE ID=" & CLIENTE(ComboBox8.SelectedIndex) & ""
         Dim cmd10 As OleDbCommand = New OleDbCommand(istruzioneSql, objConnection)
         Dim dr10 As OleDbDataReader
         dr10 = cmd10.ExecuteReader()
         dr10.Read()
 
         If dr10(0) = 1 And CheckBox4.Checked = True Then
-            istruzioneSql = "SELECT * FROM Anagrafica WHERE ID=" & CLIENTE(ComboBox1.SelectedIndex) & ""
+            istruzioneSql = "SELECT * FROM Anagrafica WHERE ID=" & CLIENTE(ComboBox8.SelectedIndex) & ""
             Dim cmd2 As OleDbCommand = New OleDbCommand(istruzioneSql, objConnection)
             Dim dr2 As OleDbDataReader
             dr2 = cmd2.ExecuteReader()

@@ -758,6 +758,7 @@ Partial Class ModPreventivo
         Me.PrintDialog1.UseEXDialog = True
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.AutoScroll = True
+        Me.ClientSize = New System.Drawing.Size(989, 636)
         Me.Controls.Add(Me.CheckBox4)
         Me.Controls.Add(Me.Button2)
         Me.Controls.Add(Me.Button4)

@@ -33,7 +33,7 @@ Partial Public Class zModPreventivo
         e.Handled = True
     End Sub
 
-    Private Sub ComboBox2_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub ComboBox2_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles ComboBox2.KeyPress
         'annulla qualsiasi tasto sulla combo serve per evitare l'inserimento di caratteri nel nome della misura 
         e.Handled = True
     End Sub
@@ -396,7 +396,7 @@ Err_routine:
         End If
     End Sub
 
-    Private Sub ComboBox2_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ComboBox2_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox2.SelectedIndexChanged
         'disabilita il pulsante se non ho inserito tutti i dati o l'importo inserito è maggiore del costo ingrosso
         Dim PRZVEN As Double
         Dim NEWIMPXING As Double

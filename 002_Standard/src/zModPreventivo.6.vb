@@ -217,9 +217,9 @@ Partial Public Class zModPreventivo
         Dim countC1 As Integer
         str2 = "SELECT count(*) FROM Anagrafica WHERE ID=@id"
         Dim rs5B As New MySql.Data.MySqlClient.MySqlCommand(str2, objConnection)
-        ' CLIENTE is indexed by ComboBox1.SelectedIndex. An index of -1, meaning nothing is
+        ' CLIENTE is indexed by ComboBox8.SelectedIndex. An index of -1, meaning nothing is
         ' selected, is out of range and raises an error.
-        rs5B.Parameters.AddWithValue("@id", CLIENTE(ComboBox1.SelectedIndex))
+        rs5B.Parameters.AddWithValue("@id", CLIENTE(ComboBox8.SelectedIndex))
 
         Dim report99 As MySql.Data.MySqlClient.MySqlDataReader = rs5B.ExecuteReader
         report99.Read()
@@ -233,7 +233,7 @@ Partial Public Class zModPreventivo
 
             str2 = "SELECT * FROM Anagrafica WHERE ID=@id"
             Dim rs5A As New MySql.Data.MySqlClient.MySqlCommand(str2, objConnection)
-            rs5A.Parameters.AddWithValue("@id", CLIENTE(ComboBox1.SelectedIndex))
+            rs5A.Parameters.AddWithValue("@id", CLIENTE(ComboBox8.SelectedIndex))
 
 
             Dim report As MySql.Data.MySqlClient.MySqlDataReader = rs5A.ExecuteReader
