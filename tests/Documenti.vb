@@ -199,6 +199,34 @@ Public Class Documenti
         Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
     End Sub
 
+    <Test>
+    Public Sub CancellaPreventivoLoTogliePerNumeroEAnno()
+        CancellaPreventivo(False)
+    End Sub
+
+    <Test>
+    Public Sub zCancellaPreventivoLoTogliePerNumeroEAnno()
+        CancellaPreventivo(True)
+    End Sub
+
+    Private Shared Sub CancellaPreventivo(ByVal remota As Boolean)
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Inizia(messaggi, remota)
+        Try
+            Emetti(principale, "ToolStripMenuItem42", If(remota, "zInsPreventivo", "InsPreventivo"), "Rossi")
+            messaggi.Clear()
+            Premi(principale, "ToolStripMenuItem44")
+            Dim preventivo As Form = Carica(If(remota, "zDelPreventivo", "DelPreventivo"))
+            Assert.AreEqual("Rossi", Casella(preventivo, "TextBox19").Text)
+            Clic(preventivo, "Button6")
+            Assert.AreEqual({"Eliminare il preventivo N°1 dell'anno " & Now.Year & " ?", "Preventivo eliminato"}, messaggi.ToArray())
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual("0|0", Leggi(remota, "SELECT (SELECT count(*) FROM Preventivi),(SELECT count(*) FROM ContenutoPreventivo)"))
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+    End Sub
+
     ' The program started and logged in (Accedi), switched to MariaDB where remota, with the data of
     ' Anagrafiche on the storage in use; the messages shown so far are dropped.
     Private Shared Function Inizia(ByVal messaggi As List(Of String), ByVal remota As Boolean) As Form

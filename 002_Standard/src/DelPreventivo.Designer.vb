@@ -734,7 +734,8 @@ Partial Class DelPreventivo
         Me.CheckBox2.Location = New System.Drawing.Point(12, 624)
         Me.CheckBox2.Name = "CheckBox2"
         Me.CheckBox2.TabIndex = 900
-        Me.CheckBox2.Text = "CheckBox2"
+        Me.CheckBox2.Text = "Prezzi dettaglio (parziali)"
+        Me.CheckBox2.Visible = False
         Me.CheckBox2.UseVisualStyleBackColor = True
         '
         'CheckBox3
@@ -743,10 +744,12 @@ Partial Class DelPreventivo
         Me.CheckBox3.Location = New System.Drawing.Point(162, 624)
         Me.CheckBox3.Name = "CheckBox3"
         Me.CheckBox3.TabIndex = 901
-        Me.CheckBox3.Text = "CheckBox3"
+        Me.CheckBox3.Text = "Prezzi dettaglio (totali)"
+        Me.CheckBox3.Visible = False
         Me.CheckBox3.UseVisualStyleBackColor = True
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.AutoScroll = True
+        Me.ClientSize = New System.Drawing.Size(990, 636)
         Me.Controls.Add(Me.CheckBox3)
         Me.Controls.Add(Me.CheckBox2)
         Me.Controls.Add(Me.TextBox23)

@@ -726,6 +726,7 @@ Partial Class zDelPreventivo
         Me.PrintDialog1.UseEXDialog = True
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.AutoScroll = True
+        Me.ClientSize = New System.Drawing.Size(990, 624)
         Me.Controls.Add(Me.TextBox23)
         Me.Controls.Add(Me.Label31)
         Me.Controls.Add(Me.Label22)
