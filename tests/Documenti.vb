@@ -118,12 +118,7 @@ Public Class Documenti
             messaggi.Clear()
             Premi(principale, "ListaToolStripMenuItem")
             Dim lista As Form = Modulo(If(remota, "zVisualDDT", "VisualDDT"))
-            Dim griglia As DataGridView = Casella(lista, "DataGridView4")
-            Assert.AreEqual(1, griglia.RowCount)
-            Assert.AreEqual(Now.Year & "|1|Bianchi Mario", String.Join("|", griglia.Rows(0).Cells(0).Value, griglia.Rows(0).Cells(3).Value, griglia.Rows(0).Cells(4).Value))
-            Clicca(griglia, 0)
-            Assert.AreEqual("Bianchi", Casella(lista, "TextBox19").Text)
-            Assert.AreEqual(2, CType(Casella(lista, "DataGridView1"), DataGridView).RowCount)
+            Elenco(lista, "Bianchi Mario")
             Clic(lista, "Button2")
             Dim fattura As Form = Modulo(If(remota, "zInsFattura", "InsFattura"))
             Assert.IsTrue(fattura.Visible)
@@ -227,6 +222,32 @@ Public Class Documenti
         Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
     End Sub
 
+    <Test>
+    Public Sub ListaPreventiviMostraIlDocumento()
+        ListaPreventivi(False)
+    End Sub
+
+    <Test>
+    Public Sub zListaPreventiviMostraIlDocumento()
+        ListaPreventivi(True)
+    End Sub
+
+    Private Shared Sub ListaPreventivi(ByVal remota As Boolean)
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Inizia(messaggi, remota)
+        Try
+            Emetti(principale, "ToolStripMenuItem42", If(remota, "zInsPreventivo", "InsPreventivo"), "Rossi")
+            messaggi.Clear()
+            Premi(principale, "ToolStripMenuItem45")
+            Dim lista As Form = Modulo(If(remota, "zVisualPreventivo", "VisualPreventivo"))
+            Elenco(lista, "Rossi Anna")
+            Assert.IsEmpty(messaggi)
+        Finally
+            Esci(principale)
+        End Try
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+    End Sub
+
     ' The program started and logged in (Accedi), switched to MariaDB where remota, with the data of
     ' Anagrafiche on the storage in use; the messages shown so far are dropped.
     Private Shared Function Inizia(ByVal messaggi As List(Of String), ByVal remota As Boolean) As Form
@@ -301,6 +322,17 @@ Public Class Documenti
         Else
             GetType(ComboBox).GetMethod("OnSelectedIndexChanged", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(combo, {EventArgs.Empty})
         End If
+    End Sub
+
+    ' The list form (DataGridView4) shows the one document, number 1 of this year made out to
+    ' destinatario; a click on it loads it: its surname and its two rows.
+    Private Shared Sub Elenco(ByVal lista As Form, ByVal destinatario As String)
+        Dim griglia As DataGridView = Casella(lista, "DataGridView4")
+        Assert.AreEqual(1, griglia.RowCount)
+        Assert.AreEqual(Now.Year & "|1|" & destinatario, String.Join("|", griglia.Rows(0).Cells(0).Value, griglia.Rows(0).Cells(3).Value, griglia.Rows(0).Cells(4).Value))
+        Clicca(griglia, 0)
+        Assert.AreEqual(destinatario.Split(" "c)(0), Casella(lista, "TextBox19").Text)
+        Assert.AreEqual(2, CType(Casella(lista, "DataGridView1"), DataGridView).RowCount)
     End Sub
 
     ' A row of the grid clicked with the left button, as the user clicks it.

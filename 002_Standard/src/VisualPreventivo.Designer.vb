@@ -790,6 +790,7 @@ Partial Class VisualPreventivo
         Me.PrintPreviewDialog1.Visible = False
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.AutoScroll = True
+        Me.ClientSize = New System.Drawing.Size(986, 751)
         Me.Controls.Add(Me.CheckBox3)
         Me.Controls.Add(Me.CheckBox2)
         Me.Controls.Add(Me.TextBox23)
