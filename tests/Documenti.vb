@@ -149,7 +149,7 @@ Public Class Documenti
         Dim messaggi As New List(Of String)
         Dim principale As Form = Inizia(messaggi, remota)
         Try
-            Dim preventivo As Form = Emetti(principale, "ToolStripMenuItem42", If(remota, "zInsPreventivo", "InsPreventivo"), "Rossi")
+            Dim preventivo As Form = Emetti(principale, "ToolStripMenuItem42", If(remota, "zInsPreventivo", "InsPreventivo"), "Rossi", "60")
             Assert.AreEqual({"Preventivo emesso", "Si desidera stampare 2 copie del preventivo appena emesso?"}, messaggi.ToArray())
             Assert.AreEqual("2", Casella(preventivo, "TextBox1").Text)
         Finally
@@ -176,7 +176,7 @@ Public Class Documenti
         Dim messaggi As New List(Of String)
         Dim principale As Form = Inizia(messaggi, remota)
         Try
-            Emetti(principale, "ToolStripMenuItem42", If(remota, "zInsPreventivo", "InsPreventivo"), "Rossi")
+            Emetti(principale, "ToolStripMenuItem42", If(remota, "zInsPreventivo", "InsPreventivo"), "Rossi", "60")
             messaggi.Clear()
             Premi(principale, "ToolStripMenuItem43")
             Dim preventivo As Form = Carica(If(remota, "zModPreventivo", "ModPreventivo"))
@@ -208,7 +208,7 @@ Public Class Documenti
         Dim messaggi As New List(Of String)
         Dim principale As Form = Inizia(messaggi, remota)
         Try
-            Emetti(principale, "ToolStripMenuItem42", If(remota, "zInsPreventivo", "InsPreventivo"), "Rossi")
+            Emetti(principale, "ToolStripMenuItem42", If(remota, "zInsPreventivo", "InsPreventivo"), "Rossi", "60")
             messaggi.Clear()
             Premi(principale, "ToolStripMenuItem44")
             Dim preventivo As Form = Carica(If(remota, "zDelPreventivo", "DelPreventivo"))
@@ -236,7 +236,7 @@ Public Class Documenti
         Dim messaggi As New List(Of String)
         Dim principale As Form = Inizia(messaggi, remota)
         Try
-            Emetti(principale, "ToolStripMenuItem42", If(remota, "zInsPreventivo", "InsPreventivo"), "Rossi")
+            Emetti(principale, "ToolStripMenuItem42", If(remota, "zInsPreventivo", "InsPreventivo"), "Rossi", "60")
             messaggi.Clear()
             Premi(principale, "ToolStripMenuItem45")
             Dim lista As Form = Modulo(If(remota, "zVisualPreventivo", "VisualPreventivo"))
@@ -245,6 +245,35 @@ Public Class Documenti
         Finally
             Esci(principale)
         End Try
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+    End Sub
+
+    <Test>
+    Public Sub NuovaOrdinazioneScriveIlDocumentoELaMerceOrdinata()
+        NuovaOrdinazione(False)
+    End Sub
+
+    <Test>
+    Public Sub zNuovaOrdinazioneScriveIlDocumentoELaMerceOrdinata()
+        NuovaOrdinazione(True)
+    End Sub
+
+    Private Shared Sub NuovaOrdinazione(ByVal remota As Boolean)
+        Dim cartella As String = Stampante()
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Inizia(messaggi, remota)
+        Try
+            Dim ordine As Form = Emetti(principale, "NuovaOrdinazioneToolStripMenuItem", If(remota, "zInsOrdinazione", "InsOrdinazione"), nota:="60", confermata:=True)
+            Assert.AreEqual({"Ordinazione salvata", "Si desidera stampare 2 copie dell'ordinazione appena emessa?"}, messaggi.ToArray())
+            Assert.AreEqual("2", Casella(ordine, "TextBox1").Text)
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual("1|" & Now.Year & "|60|SI", Leggi(remota, "SELECT Numero,Anno,Validita,Confermato FROM Ordinazioni"))
+        Assert.AreEqual("Lenti Srl|Bianchi|Mario", Leggi(remota, "SELECT RagSociale,Cognome,Nome FROM ClienteOrdinazione"))
+        Assert.AreEqual("Montatura|2" & vbLf & "Astuccio|1", Leggi(remota, "SELECT Descrizione,Quantità FROM ContenutoOrdinazione ORDER BY ID"))
+        Assert.AreEqual("Montatura|2|NO" & vbLf & "Astuccio|1|NO", Leggi(remota, "SELECT Descrizione,Qta,Consegnata FROM MerceOrdinata ORDER BY ID"))
+        Assert.AreEqual(2, Pdf(cartella, 2).Length)
         Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
     End Sub
 
@@ -270,9 +299,9 @@ Public Class Documenti
 
     ' A document emitted through the Ins form that the menu item voce opens: the second name of its
     ' list (whose surname is cognome), the first payment, two rows (2 Montatura at 50,00 and 22%, 1 Astuccio at 5,00 and
-    ' 4%, where the form shows the VAT), the reason
-    ' "Riparazione", then EMETTI (Button6). The form is returned.
-    Private Shared Function Emetti(ByVal principale As Form, ByVal voce As String, ByVal nome As String, Optional ByVal cognome As String = "Bianchi") As Form
+    ' 4%, where the form shows the VAT), the note (a DDT's reason, the validity in days of a quote
+    ' or an order), an order confirmed where confermata, then EMETTI (Button6). The form is returned.
+    Private Shared Function Emetti(ByVal principale As Form, ByVal voce As String, ByVal nome As String, Optional ByVal cognome As String = "Bianchi", Optional ByVal nota As String = "Riparazione", Optional ByVal confermata As Boolean = False) As Form
         Premi(principale, voce)
         Dim documento As Form = Modulo(nome)
         Scegli(documento, "ComboBox1", 1)
@@ -280,7 +309,8 @@ Public Class Documenti
         Scegli(documento, "ComboBox4", 0)
         Riga(documento, "2", "Montatura", "50,00", "22")
         Riga(documento, "1", "Astuccio", "5,00", "4")
-        Casella(documento, "TextBox23").Text = "Riparazione"
+        Casella(documento, "TextBox23").Text = nota
+        If confermata Then CType(Casella(documento, "CheckBox4"), CheckBox).Checked = True
         Clic(documento, "Button6")
         Return documento
     End Function
@@ -363,8 +393,17 @@ Public Class Documenti
         Clic(form, "Button5")
     End Sub
 
-    ' The cups-pdf printer set up to write its PDFs in a fresh folder, which is returned.
+    ' The cups-pdf printer set up to write its PDFs in a fresh folder, which is returned, once the
+    ' jobs still queued (the copies an earlier test printed) have gone out (a minute at most).
     Private Shared Function Stampante() As String
+        For i As Integer = 1 To 300
+            Using p As Process = Process.Start(New ProcessStartInfo("lpstat", "-o") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+                Dim coda As String = p.StandardOutput.ReadToEnd()
+                p.WaitForExit()
+                If coda.Trim() = "" Then Exit For
+            End Using
+            Thread.Sleep(200)
+        Next
         Dim cartella As String = Path.Combine(Application.StartupPath, "Stampe")
         If Directory.Exists(cartella) Then Directory.Delete(cartella, True)
         EseguiStub("print", "setup", """" & cartella & """")

@@ -23,14 +23,7 @@ Partial Class InsOrdinazione
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Me.Button10 = New System.Windows.Forms.Button
-        Me.TextBox25 = New System.Windows.Forms.TextBox
-        Me.Label34 = New System.Windows.Forms.Label
-        Me.DateTimePicker1 = New System.Windows.Forms.DateTimePicker
-        Me.TextBox24 = New System.Windows.Forms.TextBox
         Me.Label31 = New System.Windows.Forms.Label
-        Me.Label32 = New System.Windows.Forms.Label
-        Me.TextBox26 = New System.Windows.Forms.TextBox
-        Me.Label33 = New System.Windows.Forms.Label
         Me.TextBox17 = New System.Windows.Forms.TextBox
         Me.Label21 = New System.Windows.Forms.Label
         Me.TextBox16 = New System.Windows.Forms.TextBox
@@ -146,47 +139,12 @@ Partial Class InsOrdinazione
         Me.Button10.Text = "Modifica riga"
         Me.Button10.UseVisualStyleBackColor = False
         Me.Button10.Visible = False
-        Me.TextBox25.Location = New System.Drawing.Point(592, 337)
-        Me.TextBox25.Name = "TextBox25"
-        Me.TextBox25.Size = New System.Drawing.Size(144, 20)
-        Me.TextBox25.TabIndex = 594
-        Me.Label34.AutoSize = True
-        Me.Label34.Location = New System.Drawing.Point(551, 341)
-        Me.Label34.Name = "Label34"
-        Me.Label34.Size = New System.Drawing.Size(38, 13)
-        Me.Label34.TabIndex = 593
-        Me.Label34.Text = "Porto :"
-        Me.DateTimePicker1.Location = New System.Drawing.Point(362, 363)
-        Me.DateTimePicker1.Name = "DateTimePicker1"
-        Me.DateTimePicker1.Size = New System.Drawing.Size(190, 20)
-        Me.DateTimePicker1.TabIndex = 592
-        Me.TextBox24.Location = New System.Drawing.Point(362, 390)
-        Me.TextBox24.MaxLength = 50
-        Me.TextBox24.Name = "TextBox24"
-        Me.TextBox24.Size = New System.Drawing.Size(374, 20)
-        Me.TextBox24.TabIndex = 591
         Me.Label31.AutoSize = True
-        Me.Label31.Location = New System.Drawing.Point(282, 393)
+        Me.Label31.Location = New System.Drawing.Point(249, 393)
         Me.Label31.Name = "Label31"
         Me.Label31.Size = New System.Drawing.Size(74, 13)
         Me.Label31.TabIndex = 590
-        Me.Label31.Text = "Destinazione :"
-        Me.Label32.AutoSize = True
-        Me.Label32.Location = New System.Drawing.Point(271, 367)
-        Me.Label32.Name = "Label32"
-        Me.Label32.Size = New System.Drawing.Size(85, 13)
-        Me.Label32.TabIndex = 589
-        Me.Label32.Text = "Inizio Trasporto :"
-        Me.TextBox26.Location = New System.Drawing.Point(362, 337)
-        Me.TextBox26.Name = "TextBox26"
-        Me.TextBox26.Size = New System.Drawing.Size(132, 20)
-        Me.TextBox26.TabIndex = 588
-        Me.Label33.AutoSize = True
-        Me.Label33.Location = New System.Drawing.Point(309, 341)
-        Me.Label33.Name = "Label33"
-        Me.Label33.Size = New System.Drawing.Size(47, 13)
-        Me.Label33.TabIndex = 587
-        Me.Label33.Text = "Vettore :"
+        Me.Label31.Text = "Giorni di consegna :"
         Me.TextBox17.Location = New System.Drawing.Point(819, 583)
         Me.TextBox17.Name = "TextBox17"
         Me.TextBox17.Size = New System.Drawing.Size(71, 20)
@@ -229,13 +187,12 @@ Partial Class InsOrdinazione
         Me.Button9.TabIndex = 586
         Me.Button9.Text = "Calcola %"
         Me.Button9.UseVisualStyleBackColor = True
-        Me.Button9.Visible = False
         Me.Label30.AutoSize = True
-        Me.Label30.Location = New System.Drawing.Point(268, 420)
+        Me.Label30.Location = New System.Drawing.Point(258, 420)
         Me.Label30.Name = "Label30"
         Me.Label30.Size = New System.Drawing.Size(88, 13)
         Me.Label30.TabIndex = 585
-        Me.Label30.Text = "Motivo del Ordinazione :"
+        Me.Label30.Text = "Validità (giorni) :"
         Me.TextBox23.Location = New System.Drawing.Point(362, 417)
         Me.TextBox23.Name = "TextBox23"
         Me.TextBox23.Size = New System.Drawing.Size(374, 20)
@@ -257,7 +214,6 @@ Partial Class InsOrdinazione
         Me.Button4.TabIndex = 582
         Me.Button4.Text = "Ricava iva"
         Me.Button4.UseVisualStyleBackColor = True
-        Me.Button4.Visible = False
         Me.Button2.Location = New System.Drawing.Point(896, 531)
         Me.Button2.Name = "Button2"
         Me.Button2.Size = New System.Drawing.Size(75, 26)
@@ -347,7 +303,6 @@ Partial Class InsOrdinazione
         Me.ComboBox3.Name = "ComboBox3"
         Me.ComboBox3.Size = New System.Drawing.Size(58, 21)
         Me.ComboBox3.TabIndex = 563
-        Me.ComboBox3.Visible = False
         Me.Label16.AutoSize = True
         Me.Label16.BackColor = System.Drawing.SystemColors.ControlDark
         Me.Label16.Location = New System.Drawing.Point(690, 453)
@@ -355,12 +310,10 @@ Partial Class InsOrdinazione
         Me.Label16.Size = New System.Drawing.Size(56, 13)
         Me.Label16.TabIndex = 571
         Me.Label16.Text = "Sconto : €"
-        Me.Label16.Visible = False
         Me.TextBox14.Location = New System.Drawing.Point(675, 471)
         Me.TextBox14.Name = "TextBox14"
         Me.TextBox14.Size = New System.Drawing.Size(71, 20)
         Me.TextBox14.TabIndex = 564
-        Me.TextBox14.Visible = False
         Me.Label15.AutoSize = True
         Me.Label15.BackColor = System.Drawing.SystemColors.ControlDark
         Me.Label15.Location = New System.Drawing.Point(595, 453)
@@ -368,7 +321,6 @@ Partial Class InsOrdinazione
         Me.Label15.Size = New System.Drawing.Size(74, 13)
         Me.Label15.TabIndex = 570
         Me.Label15.Text = "Aliquota IVA : "
-        Me.Label15.Visible = False
         Me.Label14.AutoSize = True
         Me.Label14.BackColor = System.Drawing.SystemColors.ControlDark
         Me.Label14.Location = New System.Drawing.Point(512, 453)
@@ -424,7 +376,6 @@ Partial Class InsOrdinazione
         Me.Label25.Size = New System.Drawing.Size(24, 20)
         Me.Label25.TabIndex = 573
         Me.Label25.Text = "%"
-        Me.Label25.Visible = False
         Me.PictureBox2.BackColor = System.Drawing.SystemColors.ControlDark
         Me.PictureBox2.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
         Me.PictureBox2.Location = New System.Drawing.Point(8, 443)
@@ -785,18 +736,18 @@ Partial Class InsOrdinazione
         '
         'NumericUpDown1
         '
-        Me.NumericUpDown1.Location = New System.Drawing.Point(12, 615)
+        Me.NumericUpDown1.Location = New System.Drawing.Point(362, 390)
         Me.NumericUpDown1.Name = "NumericUpDown1"
-        Me.NumericUpDown1.Size = New System.Drawing.Size(140, 20)
+        Me.NumericUpDown1.Size = New System.Drawing.Size(60, 20)
         Me.NumericUpDown1.TabIndex = 900
         '
         'CheckBox4
         '
         Me.CheckBox4.AutoSize = True
-        Me.CheckBox4.Location = New System.Drawing.Point(162, 615)
+        Me.CheckBox4.Location = New System.Drawing.Point(362, 363)
         Me.CheckBox4.Name = "CheckBox4"
         Me.CheckBox4.TabIndex = 901
-        Me.CheckBox4.Text = "CheckBox4"
+        Me.CheckBox4.Text = "Confermato (ordina la merce)"
         Me.CheckBox4.UseVisualStyleBackColor = True
         '
         'PictureBox4
@@ -830,20 +781,14 @@ Partial Class InsOrdinazione
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.AutoScroll = True
         Me.BackColor = System.Drawing.SystemColors.Control
+        Me.ClientSize = New System.Drawing.Size(987, 659)
         Me.Controls.Add(Me.CheckBox4)
         Me.Controls.Add(Me.PictureBox6)
         Me.Controls.Add(Me.PictureBox5)
         Me.Controls.Add(Me.PictureBox4)
         Me.Controls.Add(Me.NumericUpDown1)
         Me.Controls.Add(Me.Button10)
-        Me.Controls.Add(Me.TextBox25)
-        Me.Controls.Add(Me.Label34)
-        Me.Controls.Add(Me.DateTimePicker1)
-        Me.Controls.Add(Me.TextBox24)
         Me.Controls.Add(Me.Label31)
-        Me.Controls.Add(Me.Label32)
-        Me.Controls.Add(Me.TextBox26)
-        Me.Controls.Add(Me.Label33)
         Me.Controls.Add(Me.TextBox17)
         Me.Controls.Add(Me.Label21)
         Me.Controls.Add(Me.TextBox16)
@@ -941,7 +886,6 @@ Partial Class InsOrdinazione
     Friend WithEvents Column10 As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents Column11 As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents Column12 As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents DateTimePicker1 As System.Windows.Forms.DateTimePicker
     Friend WithEvents Label1 As System.Windows.Forms.Label
     Friend WithEvents Label2 As System.Windows.Forms.Label
     Friend WithEvents Label3 As System.Windows.Forms.Label
@@ -969,9 +913,6 @@ Partial Class InsOrdinazione
     Friend WithEvents Label27 As System.Windows.Forms.Label
     Friend WithEvents Label29 As System.Windows.Forms.Label
     Friend WithEvents Label30 As System.Windows.Forms.Label
-    Friend WithEvents Label32 As System.Windows.Forms.Label
-    Friend WithEvents Label33 As System.Windows.Forms.Label
-    Friend WithEvents Label34 As System.Windows.Forms.Label
     Friend WithEvents PictureBox1 As System.Windows.Forms.PictureBox
     Friend WithEvents PictureBox2 As System.Windows.Forms.PictureBox
     Friend WithEvents TextBox1 As System.Windows.Forms.TextBox
@@ -980,7 +921,4 @@ Partial Class InsOrdinazione
     Friend WithEvents TextBox16 As System.Windows.Forms.TextBox
     Friend WithEvents TextBox17 As System.Windows.Forms.TextBox
     Friend WithEvents TextBox23 As System.Windows.Forms.TextBox
-    Friend WithEvents TextBox24 As System.Windows.Forms.TextBox
-    Friend WithEvents TextBox25 As System.Windows.Forms.TextBox
-    Friend WithEvents TextBox26 As System.Windows.Forms.TextBox
 End Class
