@@ -277,6 +277,40 @@ Public Class Documenti
         Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
     End Sub
 
+    <Test>
+    Public Sub RevisionaOrdinazioneRiscriveFornitoreRigheEMerceOrdinata()
+        RevisionaOrdinazione(False)
+    End Sub
+
+    <Test>
+    Public Sub zRevisionaOrdinazioneRiscriveFornitoreRigheEMerceOrdinata()
+        RevisionaOrdinazione(True)
+    End Sub
+
+    Private Shared Sub RevisionaOrdinazione(ByVal remota As Boolean)
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Inizia(messaggi, remota)
+        Try
+            Emetti(principale, "NuovaOrdinazioneToolStripMenuItem", If(remota, "zInsOrdinazione", "InsOrdinazione"), nota:="60", confermata:=True)
+            messaggi.Clear()
+            Premi(principale, "ToolStripMenuItem58")
+            Dim ordine As Form = Carica(If(remota, "zRevOrdinazione", "RevOrdinazione"))
+            Assert.AreEqual("Bianchi", Casella(ordine, "TextBox19").Text)
+            Assert.IsTrue(CType(Casella(ordine, "CheckBox4"), CheckBox).Checked)
+            Assert.AreEqual(2, CType(Casella(ordine, "DataGridView1"), DataGridView).RowCount)
+            Scegli(ordine, "ComboBox8", 0)
+            Riga(ordine, "3", "Lenti", "20,00", "22")
+            Clic(ordine, "Button6")
+            Assert.AreEqual({"L'Ordinazione sarà emessa con i dati visualizzati del destinatario.", "Ordinazione modificata"}, messaggi.ToArray())
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual("Verdi|Luigi", Leggi(remota, "SELECT Cognome,Nome FROM ClienteOrdinazione"))
+        Assert.AreEqual("Montatura|2" & vbLf & "Astuccio|1" & vbLf & "Lenti|3", Leggi(remota, "SELECT Descrizione,Quantità FROM ContenutoOrdinazione ORDER BY ID"))
+        Assert.AreEqual("Montatura|2" & vbLf & "Astuccio|1" & vbLf & "Lenti|3", Leggi(remota, "SELECT Descrizione,Qta FROM MerceOrdinata ORDER BY ID"))
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+    End Sub
+
     ' The program started and logged in (Accedi), switched to MariaDB where remota, with the data of
     ' Anagrafiche on the storage in use; the messages shown so far are dropped.
     Private Shared Function Inizia(ByVal messaggi As List(Of String), ByVal remota As Boolean) As Form

@@ -22,7 +22,7 @@ Partial Public Class RevOrdinazione
         e.Handled = True
     End Sub
 
-    Private Sub ComboBox2_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub ComboBox2_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles ComboBox2.KeyPress
         e.Handled = True
     End Sub
 
@@ -264,7 +264,7 @@ L0:
         End If
     End Sub
 
-    Private Sub ComboBox2_SelectedIndexChanged(sender As Object, e As System.EventArgs)
+    Private Sub ComboBox2_SelectedIndexChanged(sender As Object, e As System.EventArgs) Handles ComboBox2.SelectedIndexChanged
         On Error Resume Next
         Dim importo As Double = CDbl(TextBox14.Text)
         Dim totale As Double = CDbl(TextBox12.Text)

@@ -192,13 +192,13 @@ Partial Public Class RevOrdinazione
         Intestazione = New Data.OleDb.OleDbCommand(Query, objConnection)
         DT = Intestazione.ExecuteScalar
 
-        Query = "SELECT count(*) FROM Fornitori WHERE ID=" & CLIENTE(ComboBox1.SelectedIndex) & ""
+        Query = "SELECT count(*) FROM Fornitori WHERE ID=" & CLIENTE(ComboBox8.SelectedIndex) & ""
         SicurezzaEse = New Data.OleDb.OleDbCommand(Query, objConnection)
         esato11 = SicurezzaEse.ExecuteReader()
         esato11.Read()
         If esato11.Item(0) = 1 And CheckBox5.Checked Then
 
-            Query = "SELECT * FROM Fornitori WHERE ID=" & CLIENTE(ComboBox1.SelectedIndex) & ""
+            Query = "SELECT * FROM Fornitori WHERE ID=" & CLIENTE(ComboBox8.SelectedIndex) & ""
             cmd2 = New Data.OleDb.OleDbCommand(Query, objConnection)
             esato2 = cmd2.ExecuteReader()
             esato2.Read()

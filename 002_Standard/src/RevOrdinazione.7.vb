@@ -59,11 +59,10 @@ Partial Public Class RevOrdinazione
         reader.Close()
 
 
-        ' When goods already exist for this order, all of its rows are deleted first, and grid row
-        ' ii is then inserted only if CheckBox4 is checked. With no existing goods, a row is
-        ' inserted only when the box is checked. So after a call with the box checked, the order
-        ' holds just this one row.
-        If countmerce > 0 Then
+        ' The caller goes through the grid row by row: at the first row the goods already recorded
+        ' for this order are deleted, and each grid row ii is then inserted when CheckBox4 is
+        ' checked.
+        If countmerce > 0 And ii = 0 Then
 
             If CheckBox4.Checked = True Then
 

@@ -138,11 +138,11 @@ Partial Class RevOrdinazione
         CType(Me.PictureBox1, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.DataGridView1, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.CheckBox4.AutoSize = True
-        Me.CheckBox4.Location = New System.Drawing.Point(168, 54)
+        Me.CheckBox4.Location = New System.Drawing.Point(312, 636)
         Me.CheckBox4.Name = "CheckBox4"
-        Me.CheckBox4.Size = New System.Drawing.Size(94, 17)
+        Me.CheckBox4.Size = New System.Drawing.Size(180, 17)
         Me.CheckBox4.TabIndex = 646
-        Me.CheckBox4.Text = "Da Anagrafica"
+        Me.CheckBox4.Text = "Confermato (ordina la merce)"
         Me.CheckBox4.UseVisualStyleBackColor = True
         Me.Button2.BackColor = System.Drawing.Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer))
         Me.Button2.Location = New System.Drawing.Point(754, 480)
@@ -770,7 +770,7 @@ Partial Class RevOrdinazione
         Me.Label33.Location = New System.Drawing.Point(12, 636)
         Me.Label33.Name = "Label33"
         Me.Label33.TabIndex = 900
-        Me.Label33.Text = "Label33"
+        Me.Label33.Text = "Giorni di consegna :"
         '
         'NumericUpDown1
         '
@@ -782,19 +782,19 @@ Partial Class RevOrdinazione
         'CheckBox5
         '
         Me.CheckBox5.AutoSize = True
-        Me.CheckBox5.Location = New System.Drawing.Point(312, 636)
+        Me.CheckBox5.Location = New System.Drawing.Point(168, 54)
         Me.CheckBox5.Name = "CheckBox5"
         Me.CheckBox5.TabIndex = 902
-        Me.CheckBox5.Text = "CheckBox5"
+        Me.CheckBox5.Text = "Da Anagrafica"
         Me.CheckBox5.UseVisualStyleBackColor = True
         '
         'CheckBox6
         '
         Me.CheckBox6.AutoSize = True
-        Me.CheckBox6.Location = New System.Drawing.Point(462, 636)
+        Me.CheckBox6.Location = New System.Drawing.Point(500, 636)
         Me.CheckBox6.Name = "CheckBox6"
         Me.CheckBox6.TabIndex = 903
-        Me.CheckBox6.Text = "CheckBox6"
+        Me.CheckBox6.Text = "Consegnata"
         Me.CheckBox6.UseVisualStyleBackColor = True
         '
         'PictureBox4
@@ -822,6 +822,7 @@ Partial Class RevOrdinazione
         Me.PictureBox6.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.AutoScroll = True
+        Me.ClientSize = New System.Drawing.Size(989, 720)
         Me.Controls.Add(Me.CheckBox5)
         Me.Controls.Add(Me.PictureBox6)
         Me.Controls.Add(Me.PictureBox5)

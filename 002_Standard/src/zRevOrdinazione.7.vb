@@ -166,7 +166,7 @@ Partial Public Class zRevOrdinazione
 
         'DATI CLIENTE
         'controllo cliente
-        sSelect = "SELECT count(*) FROM Fornitori WHERE ID=" & CLIENTE(ComboBox1.SelectedIndex) & ""
+        sSelect = "SELECT count(*) FROM Fornitori WHERE ID=" & CLIENTE(ComboBox8.SelectedIndex) & ""
         Dim ComandoC As New MySqlCommand(sSelect, objConnection)
         Dim ReaderC As MySqlDataReader
         ReaderC = ComandoC.ExecuteReader
@@ -175,7 +175,7 @@ Partial Public Class zRevOrdinazione
         ReaderC.Close()
         'aggiorno cliente sc
         If RecC = 1 And CheckBox5.Checked = True Then
-            sSelect = "SELECT * FROM Fornitori WHERE ID=" & CLIENTE(ComboBox1.SelectedIndex) & ""
+            sSelect = "SELECT * FROM Fornitori WHERE ID=" & CLIENTE(ComboBox8.SelectedIndex) & ""
             Dim ComandoCli As New MySqlCommand(sSelect, objConnection)
             Dim ReaderCli As MySqlDataReader
             ReaderCli = ComandoCli.ExecuteReader

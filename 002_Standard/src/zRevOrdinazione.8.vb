@@ -73,10 +73,10 @@ Partial Public Class zRevOrdinazione
         NumRighe = objReader(0)
 
         objReader.Close()
-        ' Existing rows for the order are always deleted; a single row from grid row ii is written
-        ' back only when CheckBox4 is checked. Unchecked with no rows changes nothing, so each
-        ' call leaves at most one MerceOrdinata row for this order.
-        If NumRighe > 0 Then
+        ' The caller goes through the grid row by row: at the first row the goods already recorded
+        ' for this order are deleted, and each grid row ii is then written back when CheckBox4 is
+        ' checked.
+        If NumRighe > 0 And ii = 0 Then
             If CheckBox4.Checked = True Then
 
 
