@@ -311,6 +311,34 @@ Public Class Documenti
         Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
     End Sub
 
+    <Test>
+    Public Sub CancellaOrdinazioneLaTogliePerNumeroEAnno()
+        CancellaOrdinazione(False)
+    End Sub
+
+    <Test>
+    Public Sub zCancellaOrdinazioneLaTogliePerNumeroEAnno()
+        CancellaOrdinazione(True)
+    End Sub
+
+    Private Shared Sub CancellaOrdinazione(ByVal remota As Boolean)
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Inizia(messaggi, remota)
+        Try
+            Emetti(principale, "NuovaOrdinazioneToolStripMenuItem", If(remota, "zInsOrdinazione", "InsOrdinazione"), nota:="60")
+            messaggi.Clear()
+            Premi(principale, "ToolStripMenuItem59")
+            Dim ordine As Form = Carica(If(remota, "zDelOrdinazione", "DelOrdinazione"))
+            Assert.AreEqual("Bianchi", Casella(ordine, "TextBox19").Text)
+            Clic(ordine, "Button6")
+            Assert.AreEqual({"Eliminare l'ordinazione N°1 dell'anno " & Now.Year & " ?", "Ordinazione eliminata"}, messaggi.ToArray())
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual("0|0", Leggi(remota, "SELECT (SELECT count(*) FROM Ordinazioni),(SELECT count(*) FROM ContenutoOrdinazione)"))
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+    End Sub
+
     ' The program started and logged in (Accedi), switched to MariaDB where remota, with the data of
     ' Anagrafiche on the storage in use; the messages shown so far are dropped.
     Private Shared Function Inizia(ByVal messaggi As List(Of String), ByVal remota As Boolean) As Form

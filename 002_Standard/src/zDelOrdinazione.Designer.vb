@@ -132,11 +132,11 @@ Partial Class zDelOrdinazione
         Me.TextBox23.Size = New System.Drawing.Size(135, 20)
         Me.TextBox23.TabIndex = 559
         Me.Label31.AutoSize = True
-        Me.Label31.Location = New System.Drawing.Point(457, 410)
+        Me.Label31.Location = New System.Drawing.Point(430, 410)
         Me.Label31.Name = "Label31"
         Me.Label31.Size = New System.Drawing.Size(71, 13)
         Me.Label31.TabIndex = 558
-        Me.Label31.Text = "N° scontrino :"
+        Me.Label31.Text = "Validità (giorni) :"
         Me.Label22.AutoSize = True
         Me.Label22.BackColor = System.Drawing.SystemColors.ControlDark
         Me.Label22.Location = New System.Drawing.Point(17, 475)
@@ -735,7 +735,7 @@ Partial Class zDelOrdinazione
         Me.CheckBox4.Location = New System.Drawing.Point(12, 624)
         Me.CheckBox4.Name = "CheckBox4"
         Me.CheckBox4.TabIndex = 900
-        Me.CheckBox4.Text = "CheckBox4"
+        Me.CheckBox4.Text = "Confermato"
         Me.CheckBox4.UseVisualStyleBackColor = True
         '
         'PictureBox4
@@ -763,6 +763,7 @@ Partial Class zDelOrdinazione
         Me.PictureBox6.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.AutoScroll = True
+        Me.ClientSize = New System.Drawing.Size(990, 668)
         Me.Controls.Add(Me.PictureBox6)
         Me.Controls.Add(Me.PictureBox5)
         Me.Controls.Add(Me.PictureBox4)

@@ -293,7 +293,6 @@ Err_Handler:
             objCommand1.ExecuteReader()
 
             ' Reads exactly numrig rows, the count taken just before.
-            ReDim CLIENTE(numrig - 1)
             For I = 0 To numrig - 1
                 objDataReader1.Read()
                 ComboBox5.Items.Add(objDataReader1(0))
@@ -381,6 +380,7 @@ Err_Handler:
 
             objDataReader1 = objCommand1.ExecuteReader()
 
+            ReDim CLIENTE(numrig - 1)
             For I = 0 To numrig - 1
                 objDataReader1.Read()
                 ' A supplier with a company name shows as "Company (Surname Name)". Without one,
