@@ -221,7 +221,6 @@ Partial Class CaricoMerce
         '
         'TextBox13
         '
-        Me.TextBox13.Enabled = False
         Me.TextBox13.Location = New System.Drawing.Point(359, 429)
         Me.TextBox13.Name = "TextBox13"
         Me.TextBox13.Size = New System.Drawing.Size(151, 20)
@@ -310,7 +309,6 @@ Partial Class CaricoMerce
         '
         'TextBox26
         '
-        Me.TextBox26.Enabled = False
         Me.TextBox26.Location = New System.Drawing.Point(68, 237)
         Me.TextBox26.MaxLength = 1000
         Me.TextBox26.Multiline = True
@@ -321,7 +319,6 @@ Partial Class CaricoMerce
         '
         'TextBox12
         '
-        Me.TextBox12.Enabled = False
         Me.TextBox12.Location = New System.Drawing.Point(408, 198)
         Me.TextBox12.Name = "TextBox12"
         Me.TextBox12.Size = New System.Drawing.Size(151, 20)
@@ -329,7 +326,6 @@ Partial Class CaricoMerce
         '
         'TextBox11
         '
-        Me.TextBox11.Enabled = False
         Me.TextBox11.Location = New System.Drawing.Point(408, 172)
         Me.TextBox11.Name = "TextBox11"
         Me.TextBox11.Size = New System.Drawing.Size(151, 20)
@@ -337,7 +333,6 @@ Partial Class CaricoMerce
         '
         'TextBox10
         '
-        Me.TextBox10.Enabled = False
         Me.TextBox10.Location = New System.Drawing.Point(408, 146)
         Me.TextBox10.Name = "TextBox10"
         Me.TextBox10.Size = New System.Drawing.Size(151, 20)
@@ -345,7 +340,6 @@ Partial Class CaricoMerce
         '
         'TextBox9
         '
-        Me.TextBox9.Enabled = False
         Me.TextBox9.Location = New System.Drawing.Point(408, 120)
         Me.TextBox9.Name = "TextBox9"
         Me.TextBox9.Size = New System.Drawing.Size(151, 20)
@@ -363,7 +357,6 @@ Partial Class CaricoMerce
         '
         'TextBox8
         '
-        Me.TextBox8.Enabled = False
         Me.TextBox8.Location = New System.Drawing.Point(408, 94)
         Me.TextBox8.Name = "TextBox8"
         Me.TextBox8.Size = New System.Drawing.Size(151, 20)
@@ -381,7 +374,6 @@ Partial Class CaricoMerce
         '
         'TextBox7
         '
-        Me.TextBox7.Enabled = False
         Me.TextBox7.Location = New System.Drawing.Point(113, 198)
         Me.TextBox7.Name = "TextBox7"
         Me.TextBox7.Size = New System.Drawing.Size(190, 20)
@@ -389,7 +381,6 @@ Partial Class CaricoMerce
         '
         'TextBox6
         '
-        Me.TextBox6.Enabled = False
         Me.TextBox6.Location = New System.Drawing.Point(113, 172)
         Me.TextBox6.Name = "TextBox6"
         Me.TextBox6.Size = New System.Drawing.Size(190, 20)
@@ -397,7 +388,6 @@ Partial Class CaricoMerce
         '
         'TextBox5
         '
-        Me.TextBox5.Enabled = False
         Me.TextBox5.Location = New System.Drawing.Point(113, 146)
         Me.TextBox5.Name = "TextBox5"
         Me.TextBox5.Size = New System.Drawing.Size(190, 20)
@@ -405,7 +395,6 @@ Partial Class CaricoMerce
         '
         'TextBox4
         '
-        Me.TextBox4.Enabled = False
         Me.TextBox4.Location = New System.Drawing.Point(113, 120)
         Me.TextBox4.Name = "TextBox4"
         Me.TextBox4.Size = New System.Drawing.Size(190, 20)
@@ -423,7 +412,6 @@ Partial Class CaricoMerce
         '
         'TextBox3
         '
-        Me.TextBox3.Enabled = False
         Me.TextBox3.Location = New System.Drawing.Point(113, 94)
         Me.TextBox3.Name = "TextBox3"
         Me.TextBox3.Size = New System.Drawing.Size(190, 20)
@@ -628,7 +616,7 @@ Partial Class CaricoMerce
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.Fixed3D
         Me.Name = "CaricoMerce"
         Me.StartPosition = System.Windows.Forms.FormStartPosition.Manual
-        Me.Text = "iNet - Carico Merce"
+        Me.Text = "Carico Merce"
         CType(Me.PictureBox1, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.PictureBox2, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.PictureBox3, System.ComponentModel.ISupportInitialize).EndInit()

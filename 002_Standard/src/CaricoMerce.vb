@@ -34,6 +34,8 @@ Public Class CaricoMerce
     End Sub
 
     Private Sub TextBox1_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox1.TextChanged
+        ' A barcode typed anew is another article: the internal code of the one shown goes.
+        If RadioButton1.Checked = True Then TextBox2.Text = ""
 
         If TextBox1.Text.Length = 12 And controllaseUPC() = 1 Then
             ricercalistino()
@@ -191,9 +193,9 @@ Public Class CaricoMerce
             rdr.Read()
             conta = rdr(0)
             rdr.Close()
-            ' Only exactly one match fills the form. No match means a new product, and several
+            ' One match fills the form, and no match clears it for a new product; several
             ' matches leave the fields as they are.
-            If conta = 1 Then 'se è un vecchio riempiamo i dati con la funzione al posto opportuno
+            If conta < 2 Then 'se è un vecchio riempiamo i dati con la funzione al posto opportuno
                 riempicampidamerce()
             End If
         End If
@@ -766,6 +768,16 @@ Label1:
 
 
 #Region "MOVIMENTO"
+    ''' <summary>
+    ''' Writes the goods shown into Merce, with their supplier as picked (Merci.ScriviMerce).
+    ''' </summary>
+    Private Sub merce()
+        On Error GoTo Err_gestione
+        ScriviMerce(objConnection, Me, If(ComboBox2.SelectedIndex < 0, 0, FornitoriID(ComboBox2.SelectedIndex)))
+Err_gestione:
+        If Err.Number <> 0 Then SegnalaErrore(Me.Name)
+    End Sub
+
     Private Sub movimento()
         On Error GoTo Err_gestione
         If objConnection.State = ConnectionState.Closed Then
@@ -1740,14 +1752,22 @@ Err_gestione:
     End Sub
 
     ''' <summary>
-    ''' Writes the CARICO movement of the item shown, then shows its new stock.
+    ''' Writes the item shown and its CARICO movement, then shows its new stock.
     ''' </summary>
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+        Call merce()
         Call movimento()
         Call calcolagiacenza()
         TextBox13.Text = "0"
         MsgBox("La merce è stata caricata.")
         Call provabottone()
+    End Sub
+
+    ''' <summary>
+    ''' An internal code typed in enables the load as a barcode does.
+    ''' </summary>
+    Private Sub TextBox2_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox2.TextChanged
+        provabottone()
     End Sub
 
     Private Sub attivasecondostep()

@@ -18,6 +18,16 @@ Partial Public Class zCaricoMerce
     Private Declare Function InternetGetConnectedState Lib "wininet.dll" (ByRef Description As Integer, ByVal ReservedValue As Integer) As Boolean
 
 #Region "MOVIMENTO"
+    ''' <summary>
+    ''' Writes the goods shown into Merce, with their supplier as picked (Merci.ScriviMerce).
+    ''' </summary>
+    Private Sub merce()
+        On Error GoTo Err_gestione
+        ScriviMerce(objConnection, Me, If(ComboBox2.SelectedIndex < 0, 0, FornitoriID(ComboBox2.SelectedIndex)))
+Err_gestione:
+        If Err.Number <> 0 Then SegnalaErrore(Me.Name)
+    End Sub
+
     Private Sub movimento()
         On Error GoTo Err_gestione
         If objConnection.State = ConnectionState.Closed Then
@@ -539,6 +549,25 @@ Err_gestione:
         End If
     End Sub
 
+    ''' <summary>
+    ''' Writes the item shown and its CARICO movement, then shows its new stock.
+    ''' </summary>
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+        Call merce()
+        Call movimento()
+        Call calcolagiacenza()
+        TextBox13.Text = "0"
+        MsgBox("La merce è stata caricata.")
+        Call provabottone()
+    End Sub
+
+    ''' <summary>
+    ''' An internal code typed in enables the load as a barcode does.
+    ''' </summary>
+    Private Sub TextBox2_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox2.TextChanged
+        provabottone()
+    End Sub
+
     Private Sub attivasecondostep()
         DateTimePicker1.Enabled = True
     End Sub
@@ -562,6 +591,7 @@ Err_gestione:
         TextBox11.Text = ""
         TextBox12.Text = ""
         TextBox26.Text = ""
+        ComboBox2.Text = ""
         ComboBox4.Text = ""
     End Sub
 End Class

@@ -76,6 +76,8 @@ Partial Public Class zCaricoMerce
     End Sub
 
     Private Sub TextBox1_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox1.TextChanged
+        ' A barcode typed anew is another article: the internal code of the one shown goes.
+        If RadioButton1.Checked = True Then TextBox2.Text = ""
 
         If TextBox1.Text.Length = 12 And controllaseUPC() = 1 Then
             ricercalistino()
@@ -234,9 +236,9 @@ Partial Public Class zCaricoMerce
             rdr.Read()
             conta = rdr(0)
             rdr.Close()
-            ' Only exactly one match fills the form. No match means a new product, and several
+            ' One match fills the form, and no match clears it for a new product; several
             ' matches leave the fields as they are.
-            If conta = 1 Then 'se è un vecchio riempiamo i dati con la funzione al posto opportuno
+            If conta < 2 Then 'se è un vecchio riempiamo i dati con la funzione al posto opportuno
                 riempicampidamerce()
             End If
         End If

@@ -1,0 +1,98 @@
+Imports System.IO
+Imports MySql.Data.MySqlClient
+Imports NUnit.Framework
+
+' The warehouse jobs (Merce&Magazzini): goods loaded, changed, unloaded, moved, searched and deleted,
+' their history and statistics, the warehouses, the inventory and the barcodes, as a user works them
+' from Principale's menu, logged in, on the Access files and, for the z twins, on MariaDB after the
+' switch made through ServerRemoto's own code.
+<TestFixture>
+Public Class Magazzino
+
+    Private Const Server As String = "Data Source=127.0.0.1;Database=contabilita;User=ottica;Password=ottica;"
+
+    ' Merce&Magazzini > Carico Merce > Carico Semplice: a barcode of the suppliers' price list (Listini,
+    ' Upgrade.mdb) fills the goods' data, a new barcode is typed in; each is loaded into its warehouse.
+    ' The module check (ControlloIntegrità "Merce") refuses the item on a fresh install, so the test
+    ' begins behind it, opening the form the item opens.
+    <Test>
+    Public Sub CaricoSempliceDaListinoEMerceNuova()
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Accedi(messaggi)
+        Try
+            Sqlite("Database.mdb", "INSERT INTO Magazzino (Nome) VALUES ('Centrale'),('Vetrina')")
+            Sqlite("Upgrade.mdb", "INSERT INTO Listini (CODBAR,Linea,Modello,Calibro,Ponte,Asta,Colore,Tipologia,CODEST,PrezzoA,PrezzoV,Fornitore) VALUES ('4006381333931','Classic','RB2140','50','22','150','Nero','SOLE','RB2140-901',60,130,'Ray')")
+            Premi(principale, "ToolStripMenuItem1")
+            StringAssert.StartsWith("Riscontrato grave errore nel Database!", messaggi.Single())
+            messaggi.Clear()
+            Dim carico As Form = Apri("CaricoMerce")
+            Carica(carico, "4006381333931", Nothing, "Vetrina", "3")
+            Carica(carico, "8001234567897", "Astuccio", "Centrale", "5")
+            Assert.AreEqual({"La merce è stata caricata.", "La merce è stata caricata."}, messaggi.ToArray())
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual("4006381333931|CODINT(1)|RB2140|60.0|130.0|SOLE|Ray|Vetrina|3.0" & vbLf & "8001234567897||Astuccio|0.0|0.0|||Centrale|5.0",
+                        Sqlite("Database.mdb", "SELECT CODBAR,CODINT,Campo1,Campo2,Campo7,Campo10,FornitoreNome,Magazzino.Nome,Quantita FROM Merce JOIN Movimenti ON Movimenti.Merce=Merce.ID JOIN Magazzino ON Magazzino.ID=Magazzino2 WHERE Tipologia='CARICO' ORDER BY Merce.ID"))
+        Assert.AreEqual("RB2140|130.0|22" & vbLf & "Astuccio|0.0|", Sqlite("Database.mdb", "SELECT Nome,PrezzoV,IVAConsigliata FROM Materiale ORDER BY Merce"))
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+    End Sub
+
+    ' The same on MariaDB (zCaricoMerce), the price list still read from Upgrade.mdb.
+    <Test>
+    Public Sub CaricoSempliceDaListinoEMerceNuovaSuMySql()
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Accedi(messaggi)
+        Try
+            PassaAMySql(principale)
+            messaggi.Clear()
+            MySqlEsegui("INSERT INTO Magazzino (Nome) VALUES ('Centrale'),('Vetrina')")
+            Sqlite("Upgrade.mdb", "INSERT INTO Listini (CODBAR,Linea,Modello,Calibro,Ponte,Asta,Colore,Tipologia,CODEST,PrezzoA,PrezzoV,Fornitore) VALUES ('4006381333931','Classic','RB2140','50','22','150','Nero','SOLE','RB2140-901',60,130,'Ray')")
+            Premi(principale, "ToolStripMenuItem1")
+            Dim carico As Form = Modulo("zCaricoMerce")
+            Attendi(Function() carico.Visible)
+            Carica(carico, "4006381333931", Nothing, "Vetrina", "3")
+            Carica(carico, "8001234567897", "Astuccio", "Centrale", "5")
+            Assert.AreEqual({"La merce è stata caricata.", "La merce è stata caricata."}, messaggi.ToArray())
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual("4006381333931|CODINT(1)|RB2140|60|130|SOLE|Ray|Vetrina|3" & vbLf & "8001234567897||Astuccio|0|0|||Centrale|5",
+                        MySqlLeggi("SELECT CODBAR,CODINT,Campo1,Campo2,Campo7,Campo10,FornitoreNome,Magazzino.Nome,Quantita FROM Merce JOIN Movimenti ON Movimenti.Merce=Merce.ID JOIN Magazzino ON Magazzino.ID=Magazzino2 WHERE Tipologia='CARICO' ORDER BY Merce.ID"))
+        Assert.AreEqual("RB2140|130|22" & vbLf & "Astuccio|0|", MySqlLeggi("SELECT Nome,PrezzoV,IVAConsigliata FROM Materiale ORDER BY Merce"))
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+    End Sub
+
+    ' A barcode typed into the load form, its description where the goods are new, the warehouse
+    ' picked, the quantity, then Carica Merce.
+    Private Shared Sub Carica(ByVal carico As Form, ByVal codice As String, ByVal descrizione As String, ByVal magazzino As String, ByVal quantita As String)
+        Casella(carico, "TextBox1").Text = codice
+        If descrizione IsNot Nothing Then Casella(carico, "TextBox3").Text = descrizione
+        Dim magazzini As ComboBox = Casella(carico, "ComboBox1")
+        magazzini.SelectedIndex = magazzini.Items.IndexOf(magazzino)
+        Casella(carico, "TextBox13").Text = quantita
+        CType(Casella(carico, "Button1"), Button).PerformClick()
+    End Sub
+
+    Private Shared Sub MySqlEsegui(ByVal sql As String)
+        Using cn As New MySqlConnection(Server)
+            cn.Open()
+            Call New MySqlCommand(sql, cn).ExecuteNonQuery()
+        End Using
+    End Sub
+
+    ' The rows of a query on MariaDB, a line each, their columns joined by |.
+    Private Shared Function MySqlLeggi(ByVal sql As String) As String
+        Dim righe As New List(Of String)
+        Using cn As New MySqlConnection(Server)
+            cn.Open()
+            Using r As MySqlDataReader = New MySqlCommand(sql, cn).ExecuteReader()
+                While r.Read()
+                    righe.Add(String.Join("|", Enumerable.Range(0, r.FieldCount).Select(Function(c) r(c).ToString())))
+                End While
+            End Using
+        End Using
+        Return String.Join(vbLf, righe)
+    End Function
+
+End Class
