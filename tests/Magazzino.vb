@@ -63,6 +63,29 @@ Public Class Magazzino
         Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
     End Sub
 
+    ' Carico Semplice > Genera Codice a Barre makes the first free EAN-13 code of the shop's own range
+    ' (100...); Stampa EAN-13 opens zCodBarCreator on it, whose Stampa prints the label to PDF.
+    <Test>
+    Public Sub CaricoSempliceGeneraEStampaIlCodiceABarre()
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Accedi(messaggi)
+        Dim pdf As String()
+        Try
+            Sqlite("Database.mdb", "INSERT INTO Magazzino (Nome) VALUES ('Centrale');INSERT INTO Merce (CODBAR,Campo1) VALUES ('1000000000009','Astuccio')")
+            Dim carico As Form = Apri("CaricoMerce") ' behind the module check, as in CaricoSempliceDaListinoEMerceNuova
+            CType(Casella(carico, "Button4"), Button).PerformClick()
+            Assert.AreEqual("1000000000016", Casella(carico, "TextBox1").Text)
+            CType(Casella(carico, "Button3"), Button).PerformClick()
+            Dim etichetta As Form = Modulo("zCodBarCreator")
+            Assert.AreEqual("1000000000016", Casella(etichetta, "TextBox1").Text)
+            pdf = StampaPdf(Sub() CType(Casella(etichetta, "Button1"), Button).PerformClick())
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual(1, pdf.Length, String.Join(" / ", messaggi))
+        Assert.AreEqual("Generando un Codice a Barre i dati visualizzati saranno cancellati." & vbCr & "Procedere?", messaggi(0))
+    End Sub
+
     ' A barcode typed into the load form, its description where the goods are new, the warehouse
     ' picked, the quantity, then Carica Merce.
     Private Shared Sub Carica(ByVal carico As Form, ByVal codice As String, ByVal descrizione As String, ByVal magazzino As String, ByVal quantita As String)
@@ -73,6 +96,38 @@ Public Class Magazzino
         Casella(carico, "TextBox13").Text = quantita
         CType(Casella(carico, "Button1"), Button).PerformClick()
     End Sub
+
+    ' What stampa prints through the print preview (its Stampa pressed, as a user does) on the
+    ' cups-pdf printer: the PDF files it becomes.
+    Private Shared Function StampaPdf(ByVal stampa As Action) As String()
+        Dim cartella As String = Path.Combine(Application.StartupPath, "StampeMagazzino")
+        If Directory.Exists(cartella) Then Directory.Delete(cartella, True)
+        EseguiStub("print", "setup", """" & cartella & """")
+        Dim timer As New Timer With {.Interval = 100}
+        AddHandler timer.Tick, Sub()
+                                   For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                                       If f.GetType().Name = "PrintPreviewDialog" AndAlso f.Visible Then
+                                           Dim pulsanti As ToolStripItemCollection = f.Controls.OfType(Of ToolStrip)().Single().Items
+                                           pulsanti("Stampa").PerformClick()
+                                           pulsanti("Chiudi").PerformClick()
+                                       End If
+                                   Next
+                               End Sub
+        timer.Start()
+        Try
+            stampa()
+        Finally
+            timer.Stop()
+        End Try
+        Dim pdf As String() = {}
+        For i As Integer = 1 To 300
+            pdf = Directory.GetFiles(cartella, "*.pdf", SearchOption.AllDirectories)
+            If pdf.Length > 0 Then Exit For
+            Threading.Thread.Sleep(200)
+        Next
+        Threading.Thread.Sleep(500)
+        Return pdf
+    End Function
 
     Private Shared Sub MySqlEsegui(ByVal sql As String)
         Using cn As New MySqlConnection(Server)

@@ -981,6 +981,7 @@ Err_gestione:
 
             zCodBarCreator.MdiParent = Principale
             zCodBarCreator.Show()
+            zCodBarCreator.TextBox1.Text = TextBox1.Text
 
         End If
 
@@ -988,6 +989,7 @@ Err_gestione:
 
             zCodBarCreatorUPC.MdiParent = Principale
             zCodBarCreatorUPC.Show()
+            zCodBarCreatorUPC.TextBox1.Text = TextBox1.Text
 
         End If
 

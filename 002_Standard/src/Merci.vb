@@ -37,4 +37,43 @@ Module Merci
         EseguiComando(cn, "INSERT INTO TabCodaCaricoCodBar (CODBAR,Modello,Colore,Prezzo,Linea) VALUES (" & Segnaposti(5) & ")", t(1), t(3), t(11), prezzoV, t(7))
     End Sub
 
+    ''' <summary>
+    ''' The 95 modules (1 a bar, 0 a space) of a 13-digit EAN code: the guard, the six left digits in
+    ''' the odd (L) or even (G) set that the first digit picks, the centre, the six right digits (R),
+    ''' the guard. A 12-digit UPC-A code is the EAN code with a leading 0.
+    ''' </summary>
+    Function BarreEAN13(ByVal codice As String) As String
+        Dim L As String() = {"0001101", "0011001", "0010011", "0111101", "0100011", "0110001", "0101111", "0111011", "0110111", "0001011"}
+        Dim parita As String() = {"LLLLLL", "LLGLGG", "LLGGLG", "LLGGGL", "LGLLGG", "LGGLLG", "LGGGLL", "LGLGLG", "LGLGGL", "LGGLGL"}
+        Dim R As Func(Of Integer, String) = Function(d) L(d).Replace("0", "x").Replace("1", "0").Replace("x", "1")
+        Dim barre As String = "101"
+        For i As Integer = 1 To 12
+            Dim d As Integer = Val(codice(i))
+            If i = 7 Then barre &= "01010"
+            barre &= If(i > 6, R(d), If(parita(Val(codice(0)))(i - 1) = "L"c, L(d), StrReverse(R(d))))
+        Next
+        Return barre & "101"
+    End Function
+
+    ''' <summary>
+    ''' The bars of a 13-digit EAN or 12-digit UPC code drawn from x, y, a module wide each and alto
+    ''' high, with the digits under them.
+    ''' </summary>
+    Sub DisegnaCodiceABarre(ByVal g As Graphics, ByVal codice As String, ByVal x As Single, ByVal y As Single, ByVal modulo As Single, ByVal alto As Single)
+        Dim barre As String = BarreEAN13(If(codice.Length = 12, "0" & codice, codice))
+        For i As Integer = 0 To barre.Length - 1
+            If barre(i) = "1"c Then g.FillRectangle(Brushes.Black, x + i * modulo, y, modulo, alto)
+        Next
+        Using carattere As New Font("Arial", 8)
+            g.DrawString(codice, carattere, Brushes.Black, x + 6 * modulo, y + alto)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' The connection of the storage the warehouse forms work on (TextBoxiMerce "0": the Access file).
+    ''' </summary>
+    Function ConnessioneMerce() As DbConnection
+        Return If(Principale.TextBoxiMerce.Text = "0", ConnessioneAccess(), ConnessioneMySql())
+    End Function
+
 End Module

@@ -232,6 +232,7 @@ Err_gestione:
 
             zCodBarCreator.MdiParent = Principale
             zCodBarCreator.Show()
+            zCodBarCreator.TextBox1.Text = TextBox1.Text
 
         End If
 
@@ -239,6 +240,7 @@ Err_gestione:
 
             zCodBarCreatorUPC.MdiParent = Principale
             zCodBarCreatorUPC.Show()
+            zCodBarCreatorUPC.TextBox1.Text = TextBox1.Text
 
         End If
 

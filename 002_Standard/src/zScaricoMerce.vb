@@ -500,11 +500,13 @@ ErroreImpiegato:
         If Button3.Text = "Stampa EAN-13" Then
             zCodBarCreator.MdiParent = Principale
             zCodBarCreator.Show()
+            zCodBarCreator.TextBox1.Text = TextBox1.Text
         End If
 
         If Button3.Text = "Stampa UPC" Then
             zCodBarCreatorUPC.MdiParent = Principale
             zCodBarCreatorUPC.Show()
+            zCodBarCreatorUPC.TextBox1.Text = TextBox1.Text
         End If
 
     End Sub
