@@ -86,6 +86,68 @@ Public Class Magazzino
         Assert.AreEqual("Generando un Codice a Barre i dati visualizzati saranno cancellati." & vbCr & "Procedere?", messaggi(0))
     End Sub
 
+    ' Merce&Magazzini > Carico Merce > Carico con Fattura: the coded lines of a received invoice loaded
+    ' into the warehouse picked, a code Merce does not hold made a new item, the uncoded line left out.
+    ' The item's module check refuses it on a fresh install, as for Carico Semplice; the test begins
+    ' behind it.
+    <Test>
+    Public Sub CaricoConFatturaCaricaLeRigheDellaFattura()
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Accedi(messaggi)
+        Try
+            Sqlite("Database.mdb", FatturaRicevuta())
+            Premi(principale, "ToolStripMenuItem2")
+            StringAssert.StartsWith("Riscontrato grave errore nel Database!", messaggi.Single())
+            messaggi.Clear()
+            CaricaFattura(Apri("CaricoMerceConFattura"))
+            Assert.AreEqual({"La merce è stata caricata."}, messaggi.ToArray())
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual("4006381333931|RB2140|Vetrina|2.0" & vbLf & "8001234567897|Astuccio|Vetrina|10.0",
+                        Sqlite("Database.mdb", "SELECT CODBAR,Campo1,Magazzino.Nome,Quantita FROM Merce JOIN Movimenti ON Movimenti.Merce=Merce.ID JOIN Magazzino ON Magazzino.ID=Magazzino2 WHERE Tipologia='CARICO' ORDER BY Merce.ID"))
+        Assert.AreEqual("Astuccio|1.5|22", Sqlite("Database.mdb", "SELECT Nome,PrezzoA,IVAConsigliata FROM Materiale"))
+    End Sub
+
+    ' The same on MariaDB (zCaricoMerceConFattura).
+    <Test>
+    Public Sub CaricoConFatturaCaricaLeRigheDellaFatturaSuMySql()
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Accedi(messaggi)
+        Try
+            PassaAMySql(principale)
+            messaggi.Clear()
+            MySqlEsegui(FatturaRicevuta())
+            Premi(principale, "ToolStripMenuItem2")
+            CaricaFattura(Modulo("zCaricoMerceConFattura"))
+            Assert.AreEqual({"La merce è stata caricata."}, messaggi.ToArray())
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual("4006381333931|RB2140|Vetrina|2" & vbLf & "8001234567897|Astuccio|Vetrina|10",
+                        MySqlLeggi("SELECT CODBAR,Campo1,Magazzino.Nome,Quantita FROM Merce JOIN Movimenti ON Movimenti.Merce=Merce.ID JOIN Magazzino ON Magazzino.ID=Magazzino2 WHERE Tipologia='CARICO' ORDER BY Merce.ID"))
+    End Sub
+
+    ' Two warehouses, an item, and a received invoice of three lines: the item, a new code, a
+    ' transport without code.
+    Friend Shared Function FatturaRicevuta() As String
+        Return "INSERT INTO Magazzino (Nome) VALUES ('Centrale'),('Vetrina');" &
+               "INSERT INTO Merce (CODBAR,CODINT,Campo1) VALUES ('4006381333931','','RB2140');" &
+               "INSERT INTO FattureR (ID,Numero,Giorno,Mese,Anno) VALUES (7,12,3,5,2026);" &
+               "INSERT INTO ClienteFatturaR (Fattura,RagSociale) VALUES (7,'Lenti Srl');" &
+               "INSERT INTO ContenutoFatturaR (Fattura,Descrizione,Quantità,PrezzoUni,AliquotaIVA,CODICE) VALUES (7,'RB2140',2,60,22,'4006381333931'),(7,'Astuccio',10,1.5,22,'8001234567897'),(7,'Trasporto',1,10,22,'')"
+    End Function
+
+    ' The invoice picked, the second warehouse, Carica Merce.
+    Private Shared Sub CaricaFattura(ByVal carico As Form)
+        Dim fatture As ComboBox = Casella(carico, "ComboBox1")
+        Assert.AreEqual({"N° 12 del 3/5/2026 - Lenti Srl"}, fatture.Items.Cast(Of Object).Select(Function(f) f.ToString()).ToArray())
+        fatture.SelectedIndex = 0
+        Assert.AreEqual(3, CType(Casella(carico, "DataGridView1"), DataGridView).Rows.Count)
+        CType(Casella(carico, "ComboBox2"), ComboBox).SelectedIndex = 1
+        CType(Casella(carico, "Button1"), Button).PerformClick()
+    End Sub
+
     ' A barcode typed into the load form, its description where the goods are new, the warehouse
     ' picked, the quantity, then Carica Merce.
     Private Shared Sub Carica(ByVal carico As Form, ByVal codice As String, ByVal descrizione As String, ByVal magazzino As String, ByVal quantita As String)
