@@ -128,6 +128,92 @@ Public Class Magazzino
                         MySqlLeggi("SELECT CODBAR,Campo1,Magazzino.Nome,Quantita FROM Merce JOIN Movimenti ON Movimenti.Merce=Merce.ID JOIN Magazzino ON Magazzino.ID=Magazzino2 WHERE Tipologia='CARICO' ORDER BY Merce.ID"))
     End Sub
 
+    ' Merce&Magazzini > Modifica Merce: the item found by its barcode, its description and sale price
+    ' changed and saved; the price reaches its Materiale row, which the documents read.
+    <Test>
+    Public Sub ModificaMerceSalvaIDatiNuovi()
+        ModificaMerce(False)
+    End Sub
+
+    <Test>
+    Public Sub ModificaMerceSalvaIDatiNuoviSuMySql()
+        ModificaMerce(True)
+    End Sub
+
+    Private Shared Sub ModificaMerce(ByVal remota As Boolean)
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = AccediSu(messaggi, remota)
+        Try
+            Esegui(remota, DueMerci)
+            Premi(principale, "ModificaMerceToolStripMenuItem")
+            Dim scheda As Form = Modulo(If(remota, "zModMerce", "ModMerce"))
+            Casella(scheda, "TextBox1").Text = "4006381333931"
+            Assert.AreEqual("RB1|RB2140|22", String.Join("|", {"TextBox2", "TextBox3", "ComboBox4"}.Select(Function(n) Casella(scheda, n).Text)))
+            Casella(scheda, "TextBox3").Text = "RB2140 Nero"
+            Casella(scheda, "TextBox9").Text = "150"
+            CType(Casella(scheda, "Button1"), Button).PerformClick()
+            Assert.AreEqual({"La merce è stata modificata."}, messaggi.ToArray())
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual("RB2140 Nero|RB1|150" & vbLf & "Astuccio|AS1|5", Leggi(remota, "SELECT Campo1,CODINT,PrezzoV FROM Merce JOIN Materiale ON Materiale.Merce=Merce.ID ORDER BY Merce.ID").Replace(".0", ""))
+    End Sub
+
+    ' Merce&Magazzini > Elimina Merce: the item found by its barcode and, answered Yes, deleted with
+    ' its Materiale row and movements; the other item stays.
+    <Test>
+    Public Sub EliminaMerceLaTogliConIMovimenti()
+        EliminaMerce(False)
+    End Sub
+
+    <Test>
+    Public Sub EliminaMerceLaTogliConIMovimentiSuMySql()
+        EliminaMerce(True)
+    End Sub
+
+    Private Shared Sub EliminaMerce(ByVal remota As Boolean)
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = AccediSu(messaggi, remota)
+        Try
+            Esegui(remota, DueMerci)
+            Premi(principale, "EliminaMerceToolStripMenuItem")
+            Dim scheda As Form = Modulo(If(remota, "zEliminaMerce", "EliminaMerce"))
+            Casella(scheda, "TextBox1").Text = "4006381333931"
+            Assert.AreEqual("RB2140", Casella(scheda, "TextBox3").Text)
+            CType(Casella(scheda, "Button1"), Button).PerformClick()
+            Assert.AreEqual({"Eliminare la merce RB2140 e i suoi movimenti di magazzino?", "La merce è stata eliminata."}, messaggi.ToArray())
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual("2|Astuccio|1", Leggi(remota, "SELECT Merce.ID,Nome,(SELECT count(*) FROM Movimenti) FROM Merce JOIN Materiale ON Materiale.Merce=Merce.ID"))
+    End Sub
+
+    ' Two warehouses and two items, with their Materiale rows and a load each into Centrale.
+    Private Const DueMerci As String =
+        "INSERT INTO Magazzino (ID,Nome) VALUES (1,'Centrale'),(2,'Vetrina');" &
+        "INSERT INTO Merce (ID,CODBAR,CODINT,Campo1,Campo2,Campo7) VALUES (1,'4006381333931','RB1','RB2140',60,130),(2,'8001234567897','AS1','Astuccio',1,5);" &
+        "INSERT INTO Materiale (Nome,CodInterno,PrezzoV,PrezzoA,Merce,IVAConsigliata) VALUES ('RB2140','RB1',130,60,1,'22'),('Astuccio','AS1',5,1,2,'22');" &
+        "INSERT INTO Movimenti (Merce,Data,Tipologia,Quantita,Magazzino1,Magazzino2) VALUES (1,'2026-01-10','CARICO',5,1,1),(2,'2026-01-10','CARICO',8,1,1)"
+
+    ' The program started on fresh databases and logged in; on MariaDB after the switch when remota.
+    Private Shared Function AccediSu(ByVal messaggi As List(Of String), ByVal remota As Boolean) As Form
+        Dim principale As Form = Accedi(messaggi)
+        If remota Then
+            PassaAMySql(principale)
+            messaggi.Clear()
+        End If
+        Return principale
+    End Function
+
+    ' SQL run on the storage of the test: MariaDB when remota, else Database.mdb.
+    Private Shared Sub Esegui(ByVal remota As Boolean, ByVal sql As String)
+        If remota Then MySqlEsegui(sql) Else Sqlite("Database.mdb", sql)
+    End Sub
+
+    Private Shared Function Leggi(ByVal remota As Boolean, ByVal sql As String) As String
+        Return If(remota, MySqlLeggi(sql), Sqlite("Database.mdb", sql))
+    End Function
+
     ' Two warehouses, an item, and a received invoice of three lines: the item, a new code, a
     ' transport without code.
     Friend Shared Function FatturaRicevuta() As String

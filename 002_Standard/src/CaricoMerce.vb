@@ -769,11 +769,12 @@ Label1:
 
 #Region "MOVIMENTO"
     ''' <summary>
-    ''' Writes the goods shown into Merce, with their supplier as picked (Merci.ScriviMerce).
+    ''' Writes the goods shown into Merce, with their supplier as picked, and queues their label.
     ''' </summary>
     Private Sub merce()
         On Error GoTo Err_gestione
         ScriviMerce(objConnection, Me, If(ComboBox2.SelectedIndex < 0, 0, FornitoriID(ComboBox2.SelectedIndex)))
+        AccodaEtichetta(objConnection, Me)
 Err_gestione:
         If Err.Number <> 0 Then SegnalaErrore(Me.Name)
     End Sub

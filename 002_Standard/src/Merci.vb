@@ -7,19 +7,19 @@ Imports System.Data.Common
 Module Merci
 
     ''' <summary>
-    ''' Writes the goods shown in a load form (CaricoMerce, zCaricoMerce) into Merce: a new row when
-    ''' neither code is there yet, else over the stored row; then their Materiale row, whose VAT the
-    ''' sales read, and their barcode queued for the label print (TabCodaCaricoCodBar), as the load
-    ''' from the shops' network does. The form's boxes: 1 barcode, 2 internal code, 3-12 Campo1-Campo10
-    ''' (4 purchase and 9 sale price), 26 the note; ComboBox2 the supplier, ComboBox4 the VAT.
+    ''' Writes the goods shown in a goods form (the load forms, ModMerce) into Merce: over the row
+    ''' IDMerce, else over the row that holds either code, else as a new row; then their Materiale
+    ''' row, whose VAT the sales read. The form's boxes: 1 barcode, 2 internal code, 3-12
+    ''' Campo1-Campo10 (4 purchase and 9 sale price), 26 the note; ComboBox2 the supplier, ComboBox4
+    ''' the VAT. Returns the item's ID.
     ''' </summary>
-    Sub ScriviMerce(ByVal cn As DbConnection, ByVal carico As Form, ByVal fornitoreID As Integer)
+    Function ScriviMerce(ByVal cn As DbConnection, ByVal carico As Form, ByVal fornitoreID As Integer, Optional ByVal IDMerce As Object = Nothing) As Object
         Dim t As Func(Of Integer, String) = Function(n) CampoDi(carico, "TextBox" & n).Text
         Dim prezzoA As Double = Val(t(4).Replace(",", "."))
         Dim prezzoV As Double = Val(t(9).Replace(",", "."))
         Dim valori As Object() = New Object() {t(1), t(2), t(3), prezzoA, t(5), t(6), t(7), t(8), prezzoV, t(10), t(11), t(12)}.Concat(DividiNote(t(26))).Concat({CampoDi(carico, "ComboBox2").Text, fornitoreID}).ToArray()
         Dim campi As String() = {"CODBAR", "CODINT", "Campo1", "Campo2", "Campo3", "Campo4", "Campo5", "Campo6", "Campo7", "Campo8", "Campo9", "Campo10", "Nota1", "Nota2", "Nota3", "Nota4", "FornitoreNome", "FornitoreID"}
-        Dim IDMerce As Object = LeggiValore(cn, "SELECT ID FROM Merce WHERE (CODBAR=@p0 AND CODBAR<>'') OR (CODINT=@p1 AND CODINT<>'')", t(1), t(2))
+        If IDMerce Is Nothing Then IDMerce = LeggiValore(cn, "SELECT ID FROM Merce WHERE (CODBAR=@p0 AND CODBAR<>'') OR (CODINT=@p1 AND CODINT<>'')", t(1), t(2))
         If IDMerce Is Nothing Then
             EseguiComando(cn, "INSERT INTO Merce (" & String.Join(",", campi) & ") VALUES (" & Segnaposti(campi.Length) & ")", valori)
             IDMerce = LeggiValore(cn, "SELECT max(ID) FROM Merce")
@@ -33,8 +33,29 @@ Module Merci
         Else
             EseguiComando(cn, "INSERT INTO Materiale (Nome,CodInterno,PrezzoV,PrezzoA,CodEsterno,IVAConsigliata,Merce) VALUES (" & Segnaposti(7) & ")", valori)
         End If
-        ' Model, colour, sale price and line go with the barcode onto its label.
-        EseguiComando(cn, "INSERT INTO TabCodaCaricoCodBar (CODBAR,Modello,Colore,Prezzo,Linea) VALUES (" & Segnaposti(5) & ")", t(1), t(3), t(11), prezzoV, t(7))
+        Return IDMerce
+    End Function
+
+    ''' <summary>
+    ''' The barcode of the goods shown in a load form queued for the label print (TabCodaCaricoCodBar),
+    ''' as the load from the shops' network queues it: model, colour, sale price and line go with it.
+    ''' </summary>
+    Sub AccodaEtichetta(ByVal cn As DbConnection, ByVal carico As Form)
+        Dim t As Func(Of Integer, String) = Function(n) CampoDi(carico, "TextBox" & n).Text
+        EseguiComando(cn, "INSERT INTO TabCodaCaricoCodBar (CODBAR,Modello,Colore,Prezzo,Linea) VALUES (" & Segnaposti(5) & ")", t(1), t(3), t(11), Val(t(9).Replace(",", ".")), t(7))
+    End Sub
+
+    ''' <summary>
+    ''' The item IDMerce of Merce shown in a goods form's boxes, as ScriviMerce reads them, with its VAT.
+    ''' </summary>
+    Sub MostraMerce(ByVal cn As DbConnection, ByVal scheda As Form, ByVal IDMerce As Object)
+        Dim riga As DataRow = LeggiRighe(cn, "SELECT * FROM Merce WHERE ID=@p0", IDMerce).Rows(0)
+        For n As Integer = 1 To 12
+            CampoDi(scheda, "TextBox" & n).Text = riga(n).ToString
+        Next
+        CampoDi(scheda, "TextBox26").Text = riga(13).ToString & riga(14).ToString & riga(15).ToString & riga(16).ToString
+        CampoDi(scheda, "ComboBox2").Text = riga(17).ToString
+        CampoDi(scheda, "ComboBox4").Text = If(LeggiValore(cn, "SELECT IVAConsigliata FROM Materiale WHERE Merce=@p0", IDMerce), "").ToString
     End Sub
 
     ''' <summary>
