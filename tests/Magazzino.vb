@@ -188,6 +188,38 @@ Public Class Magazzino
         Assert.AreEqual("2|Astuccio|1", Leggi(remota, "SELECT Merce.ID,Nome,(SELECT count(*) FROM Movimenti) FROM Merce JOIN Materiale ON Materiale.Merce=Merce.ID"))
     End Sub
 
+    ' Merce&Magazzini > Scarico Merce: three of the five pieces loaded into Centrale unloaded by
+    ' barcode; the stock shown falls to two.
+    <Test>
+    Public Sub ScaricoMerceScaricaDalMagazzino()
+        ScaricoMerce(False)
+    End Sub
+
+    <Test>
+    Public Sub ScaricoMerceScaricaDalMagazzinoSuMySql()
+        ScaricoMerce(True)
+    End Sub
+
+    Private Shared Sub ScaricoMerce(ByVal remota As Boolean)
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = AccediSu(messaggi, remota)
+        Try
+            Esegui(remota, DueMerci)
+            Premi(principale, "ScaricoToolStripMenuItem")
+            Dim scarico As Form = Modulo(If(remota, "zScaricoMerce", "ScaricoMerce"))
+            Casella(scarico, "TextBox1").Text = "4006381333931"
+            Dim magazzini As ComboBox = Casella(scarico, "ComboBox1")
+            magazzini.SelectedIndex = magazzini.Items.IndexOf("Centrale")
+            Assert.AreEqual("RB2140|5", Casella(scarico, "TextBox3").Text & "|" & Casella(scarico, "TextBox14").Text)
+            Casella(scarico, "TextBox13").Text = "3"
+            CType(Casella(scarico, "Button1"), Button).PerformClick()
+            Assert.AreEqual({"La merce è stata scaricata."}, messaggi.ToArray())
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual("1|SCARICO|3|1", Leggi(remota, "SELECT Merce,Tipologia,Quantita,Magazzino2 FROM Movimenti WHERE Tipologia='SCARICO'").Replace(".0", ""))
+    End Sub
+
     ' Two warehouses and two items, with their Materiale rows and a load each into Centrale.
     Private Const DueMerci As String =
         "INSERT INTO Magazzino (ID,Nome) VALUES (1,'Centrale'),(2,'Vetrina');" &

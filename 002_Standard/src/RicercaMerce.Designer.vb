@@ -590,7 +590,7 @@ Partial Class RicercaMerce
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.Fixed3D
         Me.Name = "RicercaMerce"
         Me.StartPosition = System.Windows.Forms.FormStartPosition.Manual
-        Me.Text = "iNet  - Ricerca Merce"
+        Me.Text = "Ricerca Merce"
         CType(Me.DataGridView1, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.PictureBox1, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.PictureBox2, System.ComponentModel.ISupportInitialize).EndInit()

@@ -541,7 +541,7 @@ Partial Class ScaricoMerce
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.Fixed3D
         Me.Name = "ScaricoMerce"
         Me.StartPosition = System.Windows.Forms.FormStartPosition.Manual
-        Me.Text = "iNet - Scarico Merce"
+        Me.Text = "Scarico Merce"
         CType(Me.PictureBox1, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.PictureBox2, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.PictureBox3, System.ComponentModel.ISupportInitialize).EndInit()

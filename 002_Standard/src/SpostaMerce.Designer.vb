@@ -302,7 +302,7 @@ Partial Class SpostaMerce
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.Fixed3D
         Me.Name = "SpostaMerce"
         Me.StartPosition = System.Windows.Forms.FormStartPosition.Manual
-        Me.Text = "iNet - Sposta Merce"
+        Me.Text = "Sposta Merce"
         CType(Me.DataGridView1, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.PictureBox1, System.ComponentModel.ISupportInitialize).EndInit()
         Me.ResumeLayout(False)

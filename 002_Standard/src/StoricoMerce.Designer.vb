@@ -149,7 +149,7 @@ Partial Class StoricoMerce
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.Fixed3D
         Me.Name = "StoricoMerce"
         Me.StartPosition = System.Windows.Forms.FormStartPosition.Manual
-        Me.Text = "iNet - Storico Merce"
+        Me.Text = "Storico Merce"
         CType(Me.DataGridView1, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.PictureBox1, System.ComponentModel.ISupportInitialize).EndInit()
         Me.ResumeLayout(False)

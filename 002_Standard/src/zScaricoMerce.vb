@@ -166,7 +166,7 @@ ErroreImpiegato:
 
     End Sub
 
-    Private Sub TextBox13_KeyPress(sender As Object, e As KeyPressEventArgs)
+    Private Sub TextBox13_KeyPress(sender As Object, e As KeyPressEventArgs) Handles TextBox13.KeyPress
         If Not IsNumeric(e.KeyChar) And Asc(e.KeyChar) <> 8 Then
             e.Handled = True
         End If
