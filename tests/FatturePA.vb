@@ -25,39 +25,7 @@ Public Class FatturePA
             Premi(principale, "VecchieFtPAV11ToolStripMenuItem")
             Dim fpa As Form = Modulo("FatturePA")
             Attendi(Function() fpa.Visible)
-            ' Document 1 of this year, one invoice (Singola Fattura).
-            Casella(fpa, "TextBox57").Text = "1"
-            Casella(fpa, "TextBox147").Text = Date.Today.Year.ToString()
-            ' Transmission: the shop's VAT number, the sending number and the office's code; the
-            ' seller (the shop's data, loaded at the start) gets its tax regime and country.
-            Casella(fpa, "ComboBox1").Text = "IT"
-            Casella(fpa, "TextBox3").Text = "01234567890"
-            Casella(fpa, "TextBox4").Text = "00001"
-            Casella(fpa, "TextBox6").Text = "UFABCD"
-            CType(Casella(fpa, "ComboBox61"), ComboBox).SelectedIndex = 0
-            Casella(fpa, "ComboBox3").Text = "IT"
-            ' The customer of the issued invoice, picked from the Anagrafica.
-            CType(Casella(fpa, "ComboBox68"), ComboBox).SelectedIndex = 0
-            Casella(fpa, "ComboBox7").Text = "IT"
-            Casella(fpa, "ComboBox8").Text = "IT"
-            ' General data: an invoice in euro of the issued invoice's date.
-            Casella(fpa, "ComboBox11").Text = "TD01"
-            Casella(fpa, "ComboBox12").Text = "EUR"
-            Casella(fpa, "TextBox74").Text = Date.Today.ToString("yyyy-MM-dd")
-            Clicca(fpa, "Button15")
-            ' The two rows of the issued invoice, each with its VAT summary.
-            For Each riga As String() In {New String() {"Montatura Aurora", "1.00", "100.00", "100.00"}, New String() {"Lenti progressive", "2.00", "150.00", "300.00"}}
-                Casella(fpa, "TextBox156").Text = riga(0)
-                Casella(fpa, "TextBox157").Text = riga(1)
-                Casella(fpa, "TextBox158").Text = "PZ"
-                Casella(fpa, "TextBox162").Text = riga(2)
-                Casella(fpa, "TextBox165").Text = riga(3)
-                Casella(fpa, "TextBox166").Text = "22.00"
-                Casella(fpa, "TextBox179").Text = "22.00"
-                Casella(fpa, "TextBox181").Text = riga(3)
-                Casella(fpa, "ComboBox29").Text = "I"
-                Clicca(fpa, "Button12")
-            Next
+            Componi(fpa)
             Clicca(fpa, "Button51") ' SALVA DOCUMENTO
             Clicca(fpa, "Button52") ' GENERA FILE <XML>, in the folder the dialog proposes
             visti = messaggi.ToArray()
@@ -80,6 +48,195 @@ Public Class FatturePA
             StringAssert.Contains(atteso, testo)
         Next
         Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+    End Sub
+
+    ' The certified mail (PEC): the saved e-invoice, found in the list and marked signed with its
+    ' file, goes to the exchange system's address through the SMTP server of the PEC settings
+    ' (the stand-in on 127.0.0.1:2526); the mail carries the file and the e-invoice is marked sent.
+    <Test>
+    Public Sub FatturePAInviaTramitePECLaFatturaFirmata()
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        FatturaEmessa()
+        ' The file as the signing program leaves it, in a folder of its own.
+        Dim firmato As String = Path.Combine(Application.StartupPath, "Firmate", "IT01234567890_00001.xml.p7m")
+        Directory.CreateDirectory(Path.GetDirectoryName(firmato))
+        File.WriteAllText(firmato, "<FatturaElettronica/>")
+        Dim cartella As String = Path.Combine(Application.StartupPath, "PostaPEC")
+        If Directory.Exists(cartella) Then Directory.Delete(cartella, True)
+        Dim smtp As Process = Process.Start(New ProcessStartInfo("mono", """" & Path.Combine(Application.StartupPath, "Smtp.exe") & """ 2526 """ & cartella & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        smtp.StandardOutput.ReadLine() ' listening
+        Dim dialoghi As Timer = RispondiDialoghi(Function() firmato)
+        Try
+            Casella(principale, "TextBox7").Text = "SI"
+            Premi(principale, "VecchieFtPAV11ToolStripMenuItem")
+            Dim fpa As Form = Modulo("FatturePA")
+            Attendi(Function() fpa.Visible)
+            Componi(fpa)
+            Clicca(fpa, "Button51") ' SALVA DOCUMENTO
+            ' The list of the e-invoices: CERCA, the row picked, SET FIRMATA with the signed file.
+            Clicca(fpa, "Button59")
+            Seleziona(fpa, "DataGridView23", 0)
+            Clicca(fpa, "Button62")
+            Seleziona(fpa, "DataGridView23", 0)
+            ' The PEC account and server, saved, then the send.
+            Casella(fpa, "TextBox342").Text = "ottica.aurora@pec.example"
+            Casella(fpa, "TextBox343").Text = "segreta"
+            Clicca(fpa, "Button69")
+            Casella(fpa, "TextBox347").Text = "127.0.0.1"
+            Casella(fpa, "TextBox348").Text = "2526"
+            Clicca(fpa, "Button73")
+            messaggi.Clear()
+            Clicca(fpa, "Button53")
+            Assert.AreEqual({"Spedire la Fattura ID:1 N°2 Data:" & Date.Today.ToString("d/M/yyyy") & " All'indirizzo di PEC sdi01@pec.fatturapa.it ?", "PEC Inviata Correttamente."}, messaggi.ToArray())
+        Finally
+            dialoghi.Stop()
+            smtp.Kill()
+            Esci(principale)
+        End Try
+
+        Assert.AreEqual("SI|SI|IT01234567890_00001.xml.p7m", Sqlite("Database.mdb", "SELECT Firmata,Spedita,FileFirmato FROM FattureElettroniche"))
+        Assert.AreEqual("ottica.aurora@pec.example|segreta|sdi01@pec.fatturapa.it", Sqlite("Database.mdb", "SELECT Stato1,Stato2,Stato3 FROM TORVALIOOpzioni WHERE Descrizione='CredenzialiPEC'"))
+        Dim posta As String() = Directory.GetFiles(cartella, "*.eml")
+        Assert.AreEqual(1, posta.Length)
+        Dim testo As String = File.ReadAllText(posta(0))
+        StringAssert.Contains("From: <ottica.aurora@pec.example>", testo)
+        StringAssert.Contains("To: <sdi01@pec.fatturapa.it>", testo)
+        StringAssert.Contains("Subject: Fatturazione Elettronica XML", testo)
+        StringAssert.Contains("attachment; filename=""IT01234567890_00001.xml.p7m""", testo)
+        StringAssert.Contains(Convert.ToBase64String(Text.Encoding.ASCII.GetBytes("<FatturaElettronica/>")), testo)
+    End Sub
+
+    ' A conservation package (PdA): made in its tab, the signed e-invoice put into it from the
+    ' list (with the copy in the package's folder), then zipped.
+    <Test>
+    Public Sub FatturePACreaUnPdAConLaFatturaFirmataELoZippa()
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        FatturaEmessa()
+        Dim firmato As String = Path.Combine(Application.StartupPath, "Firmate", "IT01234567890_00001.xml.p7m")
+        Directory.CreateDirectory(Path.GetDirectoryName(firmato))
+        File.WriteAllText(firmato, "<FatturaElettronica/>")
+        Dim archivio As String = Path.Combine(Application.StartupPath, "ArchivioFtPA")
+        If Directory.Exists(archivio) Then Directory.Delete(archivio, True)
+        Dim dialoghi As Timer = RispondiDialoghi(Function() firmato)
+        Dim fpa As Form
+        Try
+            Casella(principale, "TextBox7").Text = "SI"
+            Premi(principale, "VecchieFtPAV11ToolStripMenuItem")
+            fpa = Modulo("FatturePA")
+            Attendi(Function() fpa.Visible)
+            Componi(fpa)
+            Clicca(fpa, "Button51") ' SALVA DOCUMENTO
+            Clicca(fpa, "Button59") ' CERCA
+            Seleziona(fpa, "DataGridView23", 0)
+            Clicca(fpa, "Button62") ' SET FIRMATA, with the signed file
+            Seleziona(fpa, "DataGridView23", 0)
+            Clicca(fpa, "Button88") ' to the packages
+            Casella(fpa, "TextBox364").Text = "PdA2026"
+            Casella(fpa, "TextBox361").Text = "Fatture PA " & Date.Today.Year
+            Clicca(fpa, "Button92") ' new PdA
+            Seleziona(fpa, "DataGridView24", 0)
+            Clicca(fpa, "Button86") ' the file into the PdA
+            messaggi.Clear()
+            Clicca(fpa, "Button91") ' zip
+            Assert.AreEqual(0, messaggi.Count, String.Join(" / ", messaggi))
+            Assert.IsTrue(CType(Casella(fpa, "CheckBox65"), CheckBox).Checked, "Zippato")
+        Finally
+            dialoghi.Stop()
+            Esci(principale)
+        End Try
+
+        Assert.AreEqual("PdA2026|PdA2026.zip", Sqlite("Database.mdb", "SELECT IDPdA,Zippato FROM PdA"))
+        Assert.AreEqual("PdA2026|IT01234567890_00001.xml.p7m", Sqlite("Database.mdb", "SELECT IDPdA,FileNome FROM FileGruppo"))
+        Using zip As IO.Compression.ZipArchive = IO.Compression.ZipFile.OpenRead(Path.Combine(archivio, "PdA", "PdA2026ZIP", "PdA2026.zip"))
+            Assert.AreEqual({"IT01234567890_00001.xml.p7m"}, zip.Entries.Select(Function(v) v.FullName).ToArray())
+            Using lettore As New StreamReader(zip.Entries(0).Open())
+                Assert.AreEqual("<FatturaElettronica/>", lettore.ReadToEnd())
+            End Using
+        End Using
+    End Sub
+
+    ' Home archiving: SET ARCHIVIATA on the signed e-invoice, archived at home and burnt now,
+    ' opens ArchiviazioneDomesticaFtPA, which copies the signed files into the archive's folder
+    ' on the support and records the archive's name for the e-invoice.
+    <Test>
+    Public Sub FatturePAArchiviaInCasaLaFatturaFirmata()
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        FatturaEmessa()
+        Dim firmato As String = Path.Combine(Application.StartupPath, "Firmate", "IT01234567890_00001.xml.p7m")
+        Directory.CreateDirectory(Path.GetDirectoryName(firmato))
+        File.WriteAllText(firmato, "<FatturaElettronica/>")
+        Dim supporto As String = Path.Combine(Application.StartupPath, "CDROM")
+        If Directory.Exists(supporto) Then Directory.Delete(supporto, True)
+        Directory.CreateDirectory(supporto)
+        Dim dialoghi As Timer = RispondiDialoghi(Function() firmato)
+        Try
+            Casella(principale, "TextBox7").Text = "SI"
+            Premi(principale, "VecchieFtPAV11ToolStripMenuItem")
+            Dim fpa As Form = Modulo("FatturePA")
+            Attendi(Function() fpa.Visible)
+            Componi(fpa)
+            Clicca(fpa, "Button51") ' SALVA DOCUMENTO
+            Clicca(fpa, "Button59") ' CERCA
+            Seleziona(fpa, "DataGridView23", 0)
+            Clicca(fpa, "Button62") ' SET FIRMATA, with the signed file
+            Seleziona(fpa, "DataGridView23", 0)
+            Clicca(fpa, "Button66") ' SET ARCHIVIATA: at home, burnt now
+            Dim archivio As Form = Modulo("ArchiviazioneDomesticaFtPA")
+            Attendi(Function() archivio.Visible)
+            Casella(archivio, "TextBox1").Text = "CD2026"
+            Casella(archivio, "TextBox2").Text = supporto
+            messaggi.Clear()
+            Clicca(archivio, "Button2")
+            Assert.AreEqual({"Archivio CD2026 creato."}, messaggi.ToArray())
+        Finally
+            dialoghi.Stop()
+            Esci(principale)
+        End Try
+
+        Assert.AreEqual("SI|CD2026", Sqlite("Database.mdb", "SELECT Archiviata,RifArchivio FROM FattureElettroniche"))
+        Assert.AreEqual("<FatturaElettronica/>", File.ReadAllText(Path.Combine(supporto, "CD2026", "IT01234567890_00001.xml.p7m")))
+    End Sub
+
+    ' The issued invoice composed as an e-invoice, as a user copies it into FatturePA: document 1
+    ' of this year with one invoice, the transmission and seller data, the customer picked from
+    ' the Anagrafica, the general data and the two rows with their VAT summary.
+    Private Sub Componi(ByVal fpa As Form)
+        ' Document 1 of this year, one invoice (Singola Fattura).
+        Casella(fpa, "TextBox57").Text = "1"
+        Casella(fpa, "TextBox147").Text = Date.Today.Year.ToString()
+        ' Transmission: the shop's VAT number, the sending number and the office's code; the
+        ' seller (the shop's data, loaded at the start) gets its tax regime and country.
+        Casella(fpa, "ComboBox1").Text = "IT"
+        Casella(fpa, "TextBox3").Text = "01234567890"
+        Casella(fpa, "TextBox4").Text = "00001"
+        Casella(fpa, "TextBox6").Text = "UFABCD"
+        CType(Casella(fpa, "ComboBox61"), ComboBox).SelectedIndex = 0
+        Casella(fpa, "ComboBox3").Text = "IT"
+        ' The customer of the issued invoice, picked from the Anagrafica.
+        CType(Casella(fpa, "ComboBox68"), ComboBox).SelectedIndex = 0
+        Casella(fpa, "ComboBox7").Text = "IT"
+        Casella(fpa, "ComboBox8").Text = "IT"
+        ' General data: an invoice in euro of the issued invoice's date.
+        Casella(fpa, "ComboBox11").Text = "TD01"
+        Casella(fpa, "ComboBox12").Text = "EUR"
+        Casella(fpa, "TextBox74").Text = Date.Today.ToString("yyyy-MM-dd")
+        Clicca(fpa, "Button15")
+        ' The two rows of the issued invoice, each with its VAT summary.
+        For Each riga As String() In {New String() {"Montatura Aurora", "1.00", "100.00", "100.00"}, New String() {"Lenti progressive", "2.00", "150.00", "300.00"}}
+            Casella(fpa, "TextBox156").Text = riga(0)
+            Casella(fpa, "TextBox157").Text = riga(1)
+            Casella(fpa, "TextBox158").Text = "PZ"
+            Casella(fpa, "TextBox162").Text = riga(2)
+            Casella(fpa, "TextBox165").Text = riga(3)
+            Casella(fpa, "TextBox166").Text = "22.00"
+            Casella(fpa, "TextBox179").Text = "22.00"
+            Casella(fpa, "TextBox181").Text = riga(3)
+            Casella(fpa, "ComboBox29").Text = "I"
+            Clicca(fpa, "Button12")
+        Next
     End Sub
 
     ' The shop's data, a customer, and invoice 1 issued to it with two rows, as InsFattura writes them.
@@ -105,6 +262,13 @@ Public Class FatturePA
         Loop
         Assert.IsTrue(pulsante.Visible AndAlso pulsante.Enabled, nome & " visible")
         pulsante.PerformClick()
+    End Sub
+
+    ' A row of the grid clicked, as its user clicks it.
+    Private Sub Seleziona(ByVal form As Form, ByVal nome As String, ByVal riga As Integer)
+        Dim griglia As DataGridView = Casella(form, nome)
+        griglia.CurrentCell = griglia.Item(1, riga)
+        GetType(DataGridView).GetMethod("OnCellClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(griglia, New Object() {New DataGridViewCellEventArgs(1, riga)})
     End Sub
 
     ' A timer that answers the folder dialogs with the folder they propose (OK) and the file

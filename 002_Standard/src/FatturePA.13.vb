@@ -377,7 +377,8 @@ Partial Public Class FatturePA
             ' Grid column 15 is the attached file name; an empty value stops the send.
             If DataGridView23.Item(15, DataGridView23.CurrentRow.Index).Value <> "" Then
                 If MsgBox("Spedire la Fattura ID:" & TextBox344.Text & " N°" & TextBox345.Text & " Data:" & TextBox346.Text & " All'indirizzo di PEC " & TextBox341.Text & " ?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
-                    If SendEmailPEC(TextBox342.Text, TextBox343.Text, TextBox341.Text, "Fatturazione Elettronica XML", "", System.Web.Mail.MailFormat.Text, DataGridView23.Item(15, DataGridView23.CurrentRow.Index).Value) = True Then
+                    ' Column 15 holds the name of the signed file, kept in the archive's File folder.
+                    If SendEmailPEC(TextBox342.Text, TextBox343.Text, TextBox341.Text, "Fatturazione Elettronica XML", "", System.Web.Mail.MailFormat.Text, Principale.PercorsoDati & "\ArchivioFtPA\File\" & DataGridView23.Item(15, DataGridView23.CurrentRow.Index).Value) = True Then
                         ' The invoice is marked as transmitted only after SendEmailPEC returns
                         ' True.
                         ImpostaTrasmessa("SI")

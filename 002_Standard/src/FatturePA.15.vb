@@ -105,7 +105,7 @@ Partial Public Class FatturePA
 
             ' The row is inserted before the copy. File.Copy without the overwrite flag throws if
             ' the file is already in the package folder.
-            System.IO.File.Copy(Principale.PercorsoDati & "\ArchivioFtPA\File\" & TextBox365.Text, Principale.PercorsoDati & "\ArchivioFtPA\Pda\" & DataGridView24.Item(1, DataGridView24.CurrentRow.Index).Value & "\" & TextBox365.Text)
+            System.IO.File.Copy(Principale.PercorsoDati & "\ArchivioFtPA\File\" & TextBox365.Text, Principale.PercorsoDati & "\ArchivioFtPA\PdA\" & DataGridView24.Item(1, DataGridView24.CurrentRow.Index).Value & "\" & TextBox365.Text)
 
             If objConnection.State = ConnectionState.Open Then objConnection.Close()
 
@@ -161,8 +161,6 @@ Partial Public Class FatturePA
                 ' Item(4) is used as the package folder name and Item(5) as the file name.
                 DataGridView25.Item(1, i).Value = lettore2.Item(4)
                 DataGridView25.Item(2, i).Value = lettore2.Item(5)
-                ' Windows paths ignore case, so "PdA" here and "Pda" in Button86 point to the same
-                ' folder.
                 If Not System.IO.File.Exists(Principale.PercorsoDati & "\ArchivioFtPA\PdA\" & lettore2.Item(4) & "\" & lettore2.Item(5)) Then
                     If System.IO.File.Exists(Principale.PercorsoDati & "\ArchivioFtPA\File\" & lettore2.Item(5)) Then
                         System.IO.File.Copy(Principale.PercorsoDati & "\ArchivioFtPA\File\" & lettore2.Item(5), Principale.PercorsoDati & "\ArchivioFtPA\PdA\" & lettore2.Item(4) & "\" & lettore2.Item(5))
@@ -489,7 +487,7 @@ Partial Public Class FatturePA
             Dim comando As OleDbCommand
             Dim lettore As OleDbDataReader
             If TextBox369.Text <> "" Then
-                comando = New OleDbCommand("SELECT Zippato,Firmato,Marcato,Archiviato,Chiuso FROM PdA WHERE ID=?", objConnection)
+                comando = New OleDbCommand("SELECT Zippato,Firmato,Marcato,Archiviato,Chiuso FROM PdA WHERE IDPdA=?", objConnection)
                 comando.Parameters.AddWithValue("?", TextBox369.Text)
                 lettore = comando.ExecuteReader()
                 If lettore.Read() Then

@@ -202,7 +202,7 @@ Partial Public Class FatturePA
             '============================
             '============================
             '============================
-            QueryDB = "UPDATE PdA SET Chiuso='SI' WHERE ID=?"
+            QueryDB = "UPDATE PdA SET Chiuso='SI' WHERE IDPdA=?"
             ' The PdA is marked closed before the iPdA row is inserted.
             oleAggiornaDatabase = New OleDbCommand(QueryDB, objConnection)
             oleAggiornaDatabase.Parameters.AddWithValue("?", TextBox369.Text)
@@ -274,7 +274,7 @@ Partial Public Class FatturePA
             oleEseguiComando.Parameters.AddWithValue("?", DataGridView25.Item(0, DataGridView25.CurrentRow.Index).Value)
             oleFaDataAdapter = oleEseguiComando.ExecuteScalar
             ' The database row is removed before the file on disk.
-            File.Delete(Principale.PercorsoDati & "\ArchivioFtPA\Pda\" & DataGridView25.Item(1, DataGridView25.CurrentRow.Index).Value & "\" & DataGridView25.Item(2, DataGridView25.CurrentRow.Index).Value)
+            File.Delete(Principale.PercorsoDati & "\ArchivioFtPA\PdA\" & DataGridView25.Item(1, DataGridView25.CurrentRow.Index).Value & "\" & DataGridView25.Item(2, DataGridView25.CurrentRow.Index).Value)
         End If
         ' This refreshes even when the removal was declined.
         AggiornaListaFilePdA()
@@ -424,7 +424,7 @@ Partial Public Class FatturePA
         Dim oleAggiornaDatabase As OleDbCommand
         Dim oleDatTesto As OleDbDataAdapter
         Dim QueryDB As Object
-        QueryDB = "UPDATE PdA SET Firmato='SI',FileFirmato=?,NomeFileFirmato=? WHERE ID=?"
+        QueryDB = "UPDATE PdA SET Firmato='SI',FileFirmato=?,NomeFileFirmato=? WHERE IDPdA=?"
         oleAggiornaDatabase = New OleDbCommand(QueryDB, objConnection)
         ' The full destination path and the bare file name are stored separately. Both refer to
         ' the copy in the PdA's ZIP folder, not the original the user picked.
@@ -491,7 +491,7 @@ Partial Public Class FatturePA
         Dim QueryDB As Object
         ' MarcaTemp is only ever 1 or 2 and is written as text into the statement. The other
         ' values go through positional parameters.
-        QueryDB = "UPDATE PdA SET MarcaturaTemporale2='" & MarcaTemp & "',Marcato='SI',FileMarcato=?,NomeFileMarcato=? WHERE ID=?"
+        QueryDB = "UPDATE PdA SET MarcaturaTemporale2='" & MarcaTemp & "',Marcato='SI',FileMarcato=?,NomeFileMarcato=? WHERE IDPdA=?"
         oleAggiornaDatabase = New OleDbCommand(QueryDB, objConnection)
         ' Same path and name rule as for the signed file. If the signed and stamped files share a
         ' name, the stamped copy replaces the signed one on disk.
@@ -527,7 +527,7 @@ Partial Public Class FatturePA
             Exit Sub
         End If
         If objConnection.State = ConnectionState.Closed Then objConnection.Open()
-        Dim oleAggiornaDatabase As New OleDbCommand("UPDATE PdA SET Archiviato='SI',NomeArchivio=? WHERE ID=?", objConnection)
+        Dim oleAggiornaDatabase As New OleDbCommand("UPDATE PdA SET Archiviato='SI',NomeArchivio=? WHERE IDPdA=?", objConnection)
         oleAggiornaDatabase.Parameters.AddWithValue("?", NomeArchivio)
         oleAggiornaDatabase.Parameters.AddWithValue("?", TextBox369.Text)
         Dim oleDatTesto As OleDbDataAdapter = oleAggiornaDatabase.ExecuteScalar

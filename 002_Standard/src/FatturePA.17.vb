@@ -16,7 +16,7 @@ Partial Public Class FatturePA
         Dim objDataAdapter As System.Data.OleDb.OleDbDataAdapter
         Dim strQuery As Object
 
-        strQuery = "UPDATE PdA SET NomeArchivio='',Archiviato='NO' WHERE ID=?"
+        strQuery = "UPDATE PdA SET NomeArchivio='',Archiviato='NO' WHERE IDPdA=?"
         objCommand = New OleDbCommand(strQuery, objConnection)
         objCommand.Parameters.AddWithValue("?", TextBox369.Text)
         objDataAdapter = objCommand.ExecuteScalar()
@@ -62,7 +62,7 @@ Partial Public Class FatturePA
         Dim objDataAdapter, objDataAdapter_1 As System.Data.OleDb.OleDbDataAdapter
         Dim strQuery As Object
 
-        strQuery = "UPDATE PdA SET Chiuso='NO' WHERE ID=?"
+        strQuery = "UPDATE PdA SET Chiuso='NO' WHERE IDPdA=?"
         objCommand_1 = New OleDbCommand(strQuery, objConnection)
         objCommand_1.Parameters.AddWithValue("?", TextBox369.Text)
         objDataAdapter_1 = objCommand_1.ExecuteScalar()

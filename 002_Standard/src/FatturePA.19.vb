@@ -614,6 +614,29 @@ Partial Public Class FatturePA
         caselle(data).Text = If(data.Format = DateTimePickerFormat.Custom, data.Text, data.Value.ToString("yyyy-MM-dd"))
     End Sub
 
+    ''' <summary>
+    ''' The PdA selected (TextBox369) zipped, the first step before it is signed: its folder goes
+    ''' into PdA\ID ZIP\ID.zip, where its signed and stamped copies are kept too.
+    ''' </summary>
+    Private Sub Button91_Click(sender As Object, e As EventArgs) Handles Button91.Click
+        If TextBox369.Text = "" Then
+            MsgBox("Nessun PdA selezionato.", MsgBoxStyle.Exclamation)
+            Exit Sub
+        End If
+        If CheckBox65.Checked = True Then
+            MsgBox("Il PdA risulta già Zippato.", MsgBoxStyle.Exclamation)
+            Exit Sub
+        End If
+        ZippaCartella(Principale.PercorsoDati & "\ArchivioFtPA\PdA\" & TextBox369.Text & "\", Principale.PercorsoDati & "\ArchivioFtPA\PdA\" & TextBox369.Text & "ZIP\", TextBox369.Text & ".zip")
+        If objConnection.State = ConnectionState.Closed Then objConnection.Open()
+        Dim comando As New OleDbCommand("UPDATE PdA SET Zippato=? WHERE IDPdA=?", objConnection)
+        comando.Parameters.AddWithValue("?", TextBox369.Text & ".zip")
+        comando.Parameters.AddWithValue("?", TextBox369.Text)
+        comando.ExecuteScalar()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
+        aggiornaCheck()
+    End Sub
+
     Private Sub Button15_Click(sender As Object, e As EventArgs) Handles Button15.Click
         InsericiDatiGenerali()
     End Sub

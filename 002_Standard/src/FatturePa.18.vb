@@ -10,30 +10,7 @@ Partial Public Class FatturePA
 
     Sub Zip2()
 
-        Dim objShell = CreateObject("Shell.Application")
-
-        Dim Dir As Object, File As Object
-        Dim newZip() As Byte = { _
-     80, 75, 5, 6, 0, 0, _
-     0, 0, 0, 0, 0, 0, _
-     0, 0, 0, 0, 0, 0, _
-     0, 0, 0, 0}
-        If Not Directory.Exists(Principale.PercorsoDati & "\ArchivioFtPA\iPdA\" & TextBox371.Text & "\ZIP\") Then
-            Directory.CreateDirectory(Principale.PercorsoDati & "\ArchivioFtPA\iPdA\" & TextBox371.Text & "\ZIP\")
-        Else
-        End If
-        ' The bytes go into the record's .zip before the shell opens it as a folder, and the False
-        ' argument replaces any earlier archive for the record.
-        FileIO.FileSystem.WriteAllBytes(Principale.PercorsoDati & "\ArchivioFtPA\iPdA\" & TextBox371.Text & "\ZIP\" & TextBox371.Text & ".zip", newZip, False)
-
-
-        Dim Cartella As String = Principale.PercorsoDati & "\ArchivioFtPA\iPdA\" & TextBox371.Text & "\"
-        Dir = objShell.NameSpace(Cartella)
-
-        File = objShell.NameSpace(Principale.PercorsoDati & "\ArchivioFtPA\iPdA\" & TextBox371.Text & "\ZIP\" & TextBox371.Text & ".zip")
-        ' Flag 4 hides the shell's progress dialog. Every item in the record folder is copied into
-        ' the archive.
-        File.CopyHere(Dir.Items, 4)
+        ZippaCartella(Principale.PercorsoDati & "\ArchivioFtPA\iPdA\" & TextBox371.Text & "\", Principale.PercorsoDati & "\ArchivioFtPA\iPdA\" & TextBox371.Text & "\ZIP\", TextBox371.Text & ".zip")
 
 
         If objConnection.State = ConnectionState.Closed Then
@@ -55,6 +32,37 @@ Partial Public Class FatturePA
             objConnection.Close()
         End If
 
+
+    End Sub
+
+    ''' <summary>
+    ''' Puts every item of Cartella into the zip NomeZip of CartellaZip (made anew) through the
+    ''' shell, for the iPdA (Zip2) and the PdA (Button91).
+    ''' </summary>
+    Sub ZippaCartella(ByVal Cartella As String, ByVal CartellaZip As String, ByVal NomeZip As String)
+
+        Dim objShell = CreateObject("Shell.Application")
+
+        Dim Dir As Object, File As Object
+        Dim newZip() As Byte = { _
+     80, 75, 5, 6, 0, 0, _
+     0, 0, 0, 0, 0, 0, _
+     0, 0, 0, 0, 0, 0, _
+     0, 0, 0, 0}
+        If Not Directory.Exists(CartellaZip) Then
+            Directory.CreateDirectory(CartellaZip)
+        Else
+        End If
+        ' The bytes go into the record's .zip before the shell opens it as a folder, and the False
+        ' argument replaces any earlier archive for the record.
+        FileIO.FileSystem.WriteAllBytes(CartellaZip & NomeZip, newZip, False)
+
+        Dir = objShell.NameSpace(Cartella)
+
+        File = objShell.NameSpace(CartellaZip & NomeZip)
+        ' Flag 4 hides the shell's progress dialog. Every item in the record folder is copied into
+        ' the archive.
+        File.CopyHere(Dir.Items, 4)
 
     End Sub
 
