@@ -1,0 +1,233 @@
+Imports System.IO
+Imports System.Reflection
+Imports NUnit.Framework
+
+' The Sistema TS screens (Contabilità > Sistema TS), opened from their menu items by the logged-in
+' administrator. The sendings go to the Sistema TS stand-in (stubs/SistemaTS) on https://localhost:8730,
+' where the program's endpoint settings point. The program's internet check (the maker's site) and
+' the demo check stand before each sending: the tests begin behind them, calling what the button
+' calls once they pass.
+<TestFixture>
+Public Class SistemaTS
+
+    ' The owner's Sistema TS data, as Dati Attività STS saves them.
+    Private Const Proprietario As String = "INSERT INTO SistemaTSdati (CodiceFiscale,PartitaIVA,CodiceRegione,CodiceASL,CodiceSSA,SistemaTSusername,SistemaTSpassword,PinCode) VALUES ('VRDGPP70C15F205X','01234567890','120','201','654321','UTENTE1','Parola1','1234567890')"
+
+    <Test>
+    Public Sub DatiAttivitaSTSSalvaCredenzialiEOpzioni()
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Accedi(messaggi)
+        Try
+            Premi(principale, "DatiPropietarioToolStripMenuItem")
+            Dim dati As Form = Modulo("SistemaTSdati")
+            Dim valori As String() = {"RSSMRA80A01H501U", "01234567890", "120", "201", "654321", "UTENTE1", "Parola1", "1234567890"}
+            For i As Integer = 0 To valori.Length - 1
+                Casella(dati, "TextBox" & (i + 1)).Text = valori(i)
+            Next
+            CType(Casella(dati, "Button1"), Button).PerformClick() ' SALVA DATI
+            CType(Casella(dati, "CheckBox12"), CheckBox).Checked = True ' AA (Altre Spese)
+            CType(Casella(dati, "Button2"), Button).PerformClick() ' SALVA OPZIONI
+            Attendi(Function() messaggi.Count >= 2)
+            Assert.AreEqual({"Dati salvati.", "Opzioni Salvate."}, messaggi.ToArray())
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual("RSSMRA80A01H501U|01234567890|120|201|654321|UTENTE1|Parola1|1234567890",
+                        Sqlite("Database.mdb", "SELECT CodiceFiscale,PartitaIVA,CodiceRegione,CodiceASL,CodiceSSA,SistemaTSusername,SistemaTSpassword,PinCode FROM SistemaTSdati"))
+        Assert.AreEqual("1|1", Sqlite("Database.mdb", "SELECT OptAD,OptAA FROM SistemaTSOpzioni"))
+    End Sub
+
+    <Test>
+    Public Sub InoltroScontrinoSTSInviaERiceveLaRicevutaPdf()
+        Dim servizio As Process = AvviaServizio()
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Accedi(messaggi)
+        Dim tessera As Timer = RispondiDialoghi()
+        Dim protocollo As String
+        Try
+            Sqlite("Database.mdb", Proprietario)
+            Dim rapido As Form = ApriInoltro(principale, "15")
+            Dim righe As DataGridView = Casella(rapido, "DataGridView2")
+            Riga(rapido, "Occhiali da vista", 1, 120.5D)
+            Riga(rapido, "Lenti a contatto", 3, 15D)
+            Riga(rapido, "Liquido", 1, 8D)
+            ' The second line modified (2 pairs of lenses), the third deleted.
+            Seleziona(rapido, righe, 1)
+            CType(Casella(rapido, "NumericUpDown1"), NumericUpDown).Value = 2
+            CType(Casella(rapido, "Button2"), Button).PerformClick() ' MODIFICA
+            Seleziona(rapido, righe, 2)
+            CType(Casella(rapido, "Button3"), Button).PerformClick() ' ELIMINA
+            Assert.AreEqual(2, righe.RowCount)
+            StringAssert.Contains("<numDocumento>15</numDocumento>", Casella(rapido, "TextBox8").Text)
+
+            ' INVIA: the internet check refuses here; what the button does behind it.
+            CType(Casella(rapido, "Button5"), Button).PerformClick()
+            Assert.AreEqual("Impossibile procedere. Nessun Collegamento Internet!", messaggi.Last())
+            messaggi.Clear()
+            protocollo = Invia(rapido, messaggi)
+            StringAssert.StartsWith("ESITO:000 Invio accolto", messaggi(0))
+            ' RICHIEDI RICEVUTA PDF, behind the same check.
+            Esegui(rapido, "RichiediDPF")
+        Finally
+            tessera.Stop()
+            Esci(principale)
+            servizio.Kill()
+        End Try
+        Assert.AreEqual("Invio Dati Accolto|000", Sqlite("Database.mdb", "SELECT Descrizione,CodiceEsito FROM SistemaTSEsito"))
+        Assert.AreEqual("I|RSSMRA80A01H501U|Scontrino|1", Sqlite("Database.mdb", "SELECT TipoDiOperazione,CodiceFiscale,TipoDocumento,IDEsito FROM SistemaTSGestione"))
+        Assert.AreEqual("Occhiali da vista|1|120.5|AD|15|2" & vbLf & "Lenti a contatto|2|15.0|AD|15|2",
+                        Sqlite("Database.mdb", "SELECT trim(Descrizione),Qta,PrezzoUnitario,TipoSpesa,NumScontrino,NumeroCassa FROM StoricoListaVendite ORDER BY ID"))
+        ' The stand-in received the file (three expense lines, one for each unit) and made the receipt from it.
+        Dim archivio As String = Path.Combine(Application.StartupPath, "SistemaTSServizio", "archivio", protocollo)
+        StringAssert.Contains("documenti=1", File.ReadAllText(Path.Combine(archivio, "invio.txt")))
+        Dim pdf As String = Path.Combine(Application.StartupPath, "SistemaTS", "Ric_" & protocollo & ".pdf")
+        StringAssert.Contains("Protocollo: " & protocollo, File.ReadAllText(pdf))
+    End Sub
+
+    <Test>
+    Public Sub GestioneTrasmissioneDatiElencaCorreggeEsportaERitiraIPdf()
+        Dim servizio As Process = AvviaServizio()
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Accedi(messaggi)
+        Dim dialoghi As Timer = RispondiDialoghi()
+        Dim cartella As String = Path.Combine(Application.StartupPath, "SistemaTSEsportati")
+        If Directory.Exists(cartella) Then Directory.Delete(cartella, True)
+        Directory.CreateDirectory(cartella)
+        Dim protocolli As New List(Of String)
+        Dim elenco As DataGridView
+        Try
+            Sqlite("Database.mdb", Proprietario)
+            ' Two receipts sent from Inoltro Scontrino STS; a third sale, with no card, never sent.
+            Dim rapido As Form = ApriInoltro(principale, "15")
+            CType(Casella(rapido, "Button7"), Button).PerformClick() ' Imposta Cassa: 2
+            Riga(rapido, "Occhiali da vista", 1, 120.5D)
+            protocolli.Add(Invia(rapido, messaggi))
+            CType(Casella(rapido, "Button6"), Button).PerformClick()
+            Casella(rapido, "TextBox23").Text = "16"
+            Riga(rapido, "Lenti a contatto", 2, 15D)
+            protocolli.Add(Invia(rapido, messaggi))
+            rapido.Close()
+            Sqlite("Database.mdb", "INSERT INTO StoricoListaVendite (IDLista,IDMerce,Descrizione,Qta,PrezzoUnitario,CodiceInterno,CH,IVA,DataLista,ModPag,NumScontrino,IDCliente,TesseraSanitaria,TipoSpesa,NumeroCassa) VALUES (3,0,'Montatura',1,80,'00000','S','0',date('now','localtime'),'Contanti','17',0,'','AD','2')")
+
+            Premi(principale, "InvioDatiToolStripMenuItem")
+            Dim gestione As Form = Modulo("SistemaTSGestione")
+            Attendi(Function() gestione.Visible)
+            elenco = Casella(gestione, "DataGridView1")
+            Assert.AreEqual(3, elenco.RowCount)
+            Assert.AreEqual({"Invio", "Invio", "Nessuna"}, elenco.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells(7).Value).ToArray())
+
+            ' The third sale: its health card given (swiped, then SALVA TESSERA answered Yes), then exported.
+            Seleziona(gestione, elenco, 2)
+            Assert.AreEqual("17", Casella(gestione, "TextBox23").Text)
+            Tessera = "BNCLRA85M41F205T"
+            CType(Casella(gestione, "Button6"), Button).PerformClick()
+            CType(Casella(gestione, "Button2"), Button).PerformClick()
+            Assert.AreEqual("BNCLRA85M41F205T", elenco.Rows(2).Cells(2).Value)
+            CType(Casella(gestione, "FolderBrowserDialog1"), FolderBrowserDialog).SelectedPath = cartella
+            CType(Casella(gestione, "Button18"), Button).PerformClick() ' ESPORTA SCONTRINI XLS
+
+            ' The first receipt: its outcome shown, its PDF receipt fetched (behind the internet check).
+            Seleziona(gestione, elenco, 0)
+            Assert.AreEqual(protocolli(0), Casella(gestione, "TextBox28").Text)
+            Esegui(gestione, "RichiediDPF")
+            ' SCARICA TUTTI I PDF: one for each protocol of the list.
+            CType(Casella(gestione, "FolderBrowserDialog2"), FolderBrowserDialog).SelectedPath = cartella
+            CType(Casella(gestione, "Button67"), Button).PerformClick()
+            Assert.AreEqual("Operazione completata! PDF pronti:2 - NON pronti:0", messaggi.Last(), String.Join(" / ", messaggi))
+        Finally
+            dialoghi.Stop()
+            Esci(principale)
+            servizio.Kill()
+        End Try
+        Assert.AreEqual("BNCLRA85M41F205T", Sqlite("Database.mdb", "SELECT TesseraSanitaria FROM StoricoListaVendite WHERE IDLista=3"))
+        Dim xls As String() = Directory.GetFiles(cartella, "FileXLS_*.xls")
+        Assert.AreEqual(1, xls.Length)
+        Assert.AreEqual({"NumeroScontrino" & vbTab & "DataScontrino" & vbTab & "Importo" & vbTab & "Dispositivo" & vbTab & "CodiceFiscale",
+                         " 17" & vbTab & Date.Today.ToString("dd/MM/yyyy") & vbTab & "80,00" & vbTab & "2" & vbTab & "BNCLRA85M41F205T"}, File.ReadAllLines(xls(0)))
+        StringAssert.Contains("Protocollo: " & protocolli(0), File.ReadAllText(Path.Combine(Application.StartupPath, "SistemaTS", "Ric_" & protocolli(0) & ".pdf")))
+        For Each p As String In protocolli
+            StringAssert.Contains("Protocollo: " & p, File.ReadAllText(Path.Combine(cartella, "Esito_" & p & ".pdf")))
+        Next
+    End Sub
+
+    ' The Sistema TS stand-in started on https://localhost:8730, its archive empty, with the key pair
+    ' that "setup" makes; SanitelCF.cer is put in the program's folder, as the program downloads it.
+    Private Function AvviaServizio() As Process
+        Dim cartella As String = Path.Combine(Application.StartupPath, "SistemaTSServizio")
+        EseguiStub("SistemaTS", "setup", """" & cartella & """")
+        If Directory.Exists(Path.Combine(cartella, "archivio")) Then Directory.Delete(Path.Combine(cartella, "archivio"), True)
+        File.Copy(Path.Combine(cartella, "SanitelCF.cer"), Path.Combine(Application.StartupPath, "SanitelCF.cer"), True)
+        Dim servizio As Process = Process.Start(New ProcessStartInfo("mono", String.Format("""{0}"" ""{1}"" 8730 ""{2}""", Path.Combine(Application.StartupPath, "SistemaTS.exe"), Path.Combine(cartella, "archivio"), Path.Combine(cartella, "sistemats.pfx"))) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        servizio.StandardOutput.ReadLine() ' listening
+        Return servizio
+    End Function
+
+    ' The health card that the card reader types when the program asks for it.
+    Private Tessera As String
+
+    ' A timer that answers the program's own dialogs: the prompt for the health card ("Strisciare la
+    ' Tessera Sanitaria:") with Tessera, as the card reader types it, and a folder dialog with OK on
+    ' the folder set beforehand.
+    Private Function RispondiDialoghi() As Timer
+        Tessera = "RSSMRA80A01H501U"
+        Dim timer As New Timer With {.Interval = 100}
+        AddHandler timer.Tick, Sub()
+                                   For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                                       If Not f.Visible Then Continue For
+                                       If f.GetType() Is GetType(Form) AndAlso f.Controls.OfType(Of Label).Any(Function(l) l.Text.StartsWith("Strisciare")) Then
+                                           f.Controls.OfType(Of TextBox).Single().Text = Tessera
+                                           f.DialogResult = DialogResult.OK
+                                       ElseIf f.GetType().FullName.EndsWith("DialogForm") Then
+                                           f.DialogResult = DialogResult.OK
+                                       End If
+                                   Next
+                               End Sub
+        timer.Start()
+        Return timer
+    End Function
+
+    ' Inoltro Scontrino STS opened from its menu item, the health card swiped, the receipt number
+    ' given and the cash register 2.
+    Private Function ApriInoltro(ByVal principale As Form, ByVal numero As String) As Form
+        Premi(principale, "InvioRapidoToolStripMenuItem")
+        Dim rapido As Form = Modulo("SistemaTSRapido")
+        Attendi(Function() rapido.Visible)
+        CType(Casella(rapido, "Button6"), Button).PerformClick() ' INSERISCI TESSERA SANITARIA
+        Assert.AreEqual(Tessera, Casella(rapido, "TextBox20").Text)
+        Casella(rapido, "TextBox23").Text = numero
+        Casella(rapido, "TextBox21").Text = "2"
+        Return rapido
+    End Function
+
+    ' A line of the receipt (type AD, CE marked device) added with AGGIUNGI.
+    Private Sub Riga(ByVal rapido As Form, ByVal descrizione As String, ByVal quantita As Integer, ByVal prezzo As Decimal)
+        Casella(rapido, "TextBox1").Text = descrizione
+        CType(Casella(rapido, "NumericUpDown1"), NumericUpDown).Value = quantita
+        CType(Casella(rapido, "NumericUpDown2"), NumericUpDown).Value = prezzo
+        CType(Casella(rapido, "ComboBox2"), ComboBox).SelectedItem = "AD - Marchio CE"
+        CType(Casella(rapido, "Button1"), Button).PerformClick()
+    End Sub
+
+    ' A row of the grid clicked.
+    Private Sub Seleziona(ByVal form As Form, ByVal griglia As DataGridView, ByVal riga As Integer)
+        griglia.CurrentCell = griglia.Rows(riga).Cells(1)
+        form.GetType().GetMethod(griglia.Name & "_CellClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(form, {griglia, New DataGridViewCellEventArgs(1, riga)})
+    End Sub
+
+    ' What INVIA does behind the internet and demo checks (SistemaTSRapido.Button5_Click): the
+    ' sending, then the sale and the operation saved and the form reset. The protocol received.
+    Private Function Invia(ByVal rapido As Form, ByVal messaggi As List(Of String)) As String
+        Dim esito As Integer = Esegui(rapido, "InvioDati")
+        Assert.AreNotEqual(0, esito, String.Join(" / ", messaggi))
+        If Not CBool(Esegui(rapido, "GiàEmesso")) Then Esegui(rapido, "SalvaVendita")
+        Esegui(rapido, "SalvaOperazione", esito)
+        Esegui(rapido, "Resetstart")
+        Return Sqlite("Database.mdb", "SELECT Protocollo FROM SistemaTSEsito WHERE ID=" & esito)
+    End Function
+
+    ' A method of the form, called as its button's handler calls it.
+    Private Function Esegui(ByVal form As Form, ByVal nome As String, ByVal ParamArray argomenti As Object()) As Object
+        Return form.GetType().GetMethod(nome, BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic).Invoke(form, argomenti)
+    End Function
+
+End Class
