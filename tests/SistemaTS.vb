@@ -90,9 +90,7 @@ Public Class SistemaTS
         Dim messaggi As New List(Of String)
         Dim principale As Form = Accedi(messaggi)
         Dim dialoghi As Timer = RispondiDialoghi()
-        Dim cartella As String = Path.Combine(Application.StartupPath, "SistemaTSEsportati")
-        If Directory.Exists(cartella) Then Directory.Delete(cartella, True)
-        Directory.CreateDirectory(cartella)
+        Dim cartella As String = CartellaVuota()
         Dim protocolli As New List(Of String)
         Dim elenco As DataGridView
         Try
@@ -149,6 +147,84 @@ Public Class SistemaTS
             StringAssert.Contains("Protocollo: " & p, File.ReadAllText(Path.Combine(cartella, "Esito_" & p & ".pdf")))
         Next
     End Sub
+
+    <Test>
+    Public Sub InvioDaXMLMostraLoScontrinoInviaEGestisceLOperazione()
+        Dim servizio As Process = AvviaServizio()
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Accedi(messaggi)
+        Dim dialoghi As Timer = RispondiDialoghi()
+        Dim cartella As String = CartellaVuota()
+        ' The file another program writes for the delegate: the fiscal codes encrypted with SanitelCF.cer.
+        Dim fileXml As String = Path.Combine(cartella, "scontrino21.xml")
+        File.WriteAllText(fileXml, "<?xml version=""1.0"" encoding=""UTF-8""?>" & vbCrLf & "<precompilata>" & vbCrLf &
+            "<proprietario>" & vbCrLf & "<codiceRegione>120</codiceRegione>" & vbCrLf & "<codiceAsl>201</codiceAsl>" & vbCrLf & "<codiceSSA>654321</codiceSSA>" & vbCrLf &
+            "<cfProprietario>" & Cifra("VRDGPP70C15F205X") & "</cfProprietario>" & vbCrLf & "</proprietario>" & vbCrLf &
+            "<documentoSpesa>" & vbCrLf & "<idSpesa>" & vbCrLf & "<pIva>01234567890</pIva>" & vbCrLf & "<dataEmissione>2026-03-05</dataEmissione>" & vbCrLf &
+            "<numDocumentoFiscale>" & vbCrLf & "<dispositivo>2</dispositivo>" & vbCrLf & "<numDocumento>21</numDocumento>" & vbCrLf & "</numDocumentoFiscale>" & vbCrLf & "</idSpesa>" & vbCrLf &
+            "<dataPagamento>2026-03-05</dataPagamento>" & vbCrLf & "<flagOperazione>I</flagOperazione>" & vbCrLf & "<cfCittadino>" & Cifra("RSSMRA80A01H501U") & "</cfCittadino>" & vbCrLf &
+            "<voceSpesa>" & vbCrLf & "<tipoSpesa>AD</tipoSpesa>" & vbCrLf & "<importo>45.50</importo>" & vbCrLf & "</voceSpesa>" & vbCrLf &
+            "<voceSpesa>" & vbCrLf & "<tipoSpesa>AD</tipoSpesa>" & vbCrLf & "<importo>30.00</importo>" & vbCrLf & "</voceSpesa>" & vbCrLf & "</documentoSpesa>" & vbCrLf & "</precompilata>")
+        Dim rotto As String = Path.Combine(cartella, "rotto.xml")
+        File.WriteAllText(rotto, File.ReadAllText(fileXml).Replace("<flagOperazione>I</flagOperazione>", ""))
+        Dim protocollo As String
+        Try
+            Sqlite("Database.mdb", Proprietario)
+            ' The shop's company data, which the receipt shows in its header.
+            Sqlite("Database.mdb", "INSERT INTO DatiFatture (ID,Nome,Via,N,CAP,Citta,Stato,Piva) VALUES (1,'Ottica Rossi','Via Roma','1','00100','Roma','Italia','01234567890')")
+            Premi(principale, "InvioDaXMLToolStripMenuItem")
+            Dim xml As Form = Modulo("SistemaTSXML")
+            Attendi(Function() xml.Visible)
+            Dim sfoglia As OpenFileDialog = Casella(xml, "OpenFileDialog2")
+            sfoglia.FileName = rotto
+            CType(Casella(xml, "Button19"), Button).PerformClick() ' Sfoglia...: a file the schema refuses
+            Assert.AreEqual("File XML non valido!", messaggi.Last())
+            Assert.AreEqual("", Casella(xml, "TextBox45").Text)
+            sfoglia.FileName = fileXml
+            CType(Casella(xml, "Button19"), Button).PerformClick()
+            StringAssert.Contains("Totale                            €  75,50", Casella(xml, "TextBox47").Text)
+            StringAssert.Contains("Scontrino n° 21", Casella(xml, "TextBox47").Text)
+            Assert.IsTrue({"CheckBox2", "CheckBox3", "CheckBox8", "CheckBox10"}.All(Function(c) CType(Casella(xml, c), CheckBox).Checked))
+            ' INVIA FILE XML: the demo check refuses here; what the button does behind it.
+            messaggi.Clear()
+            CType(Casella(xml, "Button20"), Button).PerformClick()
+            Assert.AreEqual("Nella Versione DEMO non è consentito Procedere all'invio.", messaggi.Single())
+            protocollo = Esegui(xml, "RichiediDPFXML", Casella(xml, "TextBox45").Text)
+            StringAssert.StartsWith("ESITO:000 Invio accolto", messaggi(1))
+
+            ' Gestione Operazioni da File XML: CERCA (all years), the operation chosen, its CSV.
+            CType(Casella(xml, "TabControl3"), TabControl).SelectedTab = Casella(xml, "TabPage10")
+            CType(Casella(xml, "RadioButton19"), RadioButton).Checked = True
+            CType(Casella(xml, "Button28"), Button).PerformClick()
+            Dim operazioni As DataGridView = Casella(xml, "DataGridView4")
+            Assert.AreEqual(1, operazioni.RowCount)
+            Assert.AreEqual({protocollo, "Primo Invio", "Invio accolto"}, {operazioni.Rows(0).Cells(2).Value, operazioni.Rows(0).Cells(3).Value, operazioni.Rows(0).Cells(5).Value})
+            Seleziona(xml, operazioni, 0)
+            StringAssert.Contains("<numDocumento>21</numDocumento>", Casella(xml, "TextBox49").Text)
+            CType(Casella(xml, "Button33"), Button).PerformClick() ' Richiedi CSV
+            Assert.AreEqual("Nessun Errore", Casella(xml, "TextBox60").Text)
+        Finally
+            dialoghi.Stop()
+            Esci(principale)
+            servizio.Kill()
+        End Try
+        Assert.AreEqual("I|File XML|" & fileXml, Sqlite("Database.mdb", "SELECT G.TipoDiOperazione,G.TipoDocumento,E.FileAllegato FROM SistemaTSGestione G JOIN SistemaTSEsito E ON E.ID=G.IDEsito"))
+        StringAssert.Contains("Documenti accolti: 1", File.ReadAllText(Path.Combine(Application.StartupPath, "SistemaTS", "Ric_" & protocollo & ".pdf")))
+    End Sub
+
+    ' The folder the tests choose in the program's folder dialogs, made empty.
+    Private Function CartellaVuota() As String
+        Dim cartella As String = Path.Combine(Application.StartupPath, "SistemaTSEsportati")
+        If Directory.Exists(cartella) Then Directory.Delete(cartella, True)
+        Directory.CreateDirectory(cartella)
+        Return cartella
+    End Function
+
+    ' A code encrypted as the program encrypts it for the Sistema TS (SanitelCF.cer, RSA PKCS#1 v1.5, base64).
+    Private Function Cifra(ByVal testo As String) As String
+        Dim chiave As Security.Cryptography.RSACryptoServiceProvider = New Security.Cryptography.X509Certificates.X509Certificate2(Path.Combine(Application.StartupPath, "SanitelCF.cer")).PublicKey.Key
+        Return Convert.ToBase64String(chiave.Encrypt(Text.Encoding.ASCII.GetBytes(testo), False))
+    End Function
 
     ' The Sistema TS stand-in started on https://localhost:8730, its archive empty, with the key pair
     ' that "setup" makes; SanitelCF.cer is put in the program's folder, as the program downloads it.

@@ -354,6 +354,7 @@ Fine:
                 Exit Sub
             End If
             TextBox45.Text = OpenFileDialog2.FileName
+            InviaDaXML = TextBox45.Text
             MostraXMLdaFile()
             Dim Operazione As String
             ' Any failure while building the preview, such as provider fields never loaded and
@@ -542,6 +543,271 @@ Fine:
     End Sub
 
 
-    Private Sub RichiediDPFXML(ByVal FileXML As String)
+    ''' <summary>
+    ''' Sends the XML file given (zipped, with the owner's data and the encrypted PIN) to the Sistema
+    ''' TS, records the outcome (SistemaTSEsito, the file as FileAllegato) and the operation
+    ''' (SistemaTSGestione, document "File XML"), then requests its PDF receipt, saved as
+    ''' SistemaTS\Ric_protocol.pdf and opened. Returns the protocol, "" when the sending failed.
+    ''' </summary>
+    Private Function RichiediDPFXML(ByVal FileXML As String) As String
+        Try
+            ZipSystem(FileXML)
+            Dim richiesta As New WsScontrino730.inviaFileMtomRequest With {.nomeFileAllegato = "scontrinoXML.zip", .opzionale1 = "", .opzionale2 = "", .opzionale3 = "",
+                .datiProprietario = New WsScontrino730.proprietario With {.cfProprietario = CodFiscP, .codiceAsl = CodASL, .codiceRegione = CodRegione, .codiceSSA = CodSSA},
+                .documento = ReadAllBytes(Application.StartupPath & "\SistemaTS\scontrinoXML.zip"), .pincodeInvianteCifrato = CifraPinCode(PinCodeP)}
+            Dim invio As New WsScontrino730.InvioTelematicoSS730pMtomClient("InvioTelematicoSS730pMtomPort", Principale.EndPointInvio)
+            invio.Endpoint.Behaviors.Add(New ClasseBasicAut.BasicAuthenticationBehavior(UsernameP, PasswordP))
+            Dim ricevuta As WsScontrino730.ricevutaInvio = invio.inviaFileMtom(richiesta).return
+            If Not BackgroundWorker4.IsBusy Then MsgBox("ESITO:" & ricevuta.codiceEsito & " " & ricevuta.descrizioneEsito & " IDERR. " & ricevuta.idErrore & vbCrLf & "DATA ACC. " & ricevuta.dataAccoglienza & " PROT." & ricevuta.protocollo, MsgBoxStyle.Information)
+            If ricevuta.protocollo = "" Then Return ""
+            Dim testo As String = ReadAllText(FileXML).ToUpper
+            If objConnection.State = ConnectionState.Closed Then objConnection.Open()
+            Dim comando As New OleDbCommand("INSERT INTO SistemaTSEsito (Protocollo,Descrizione,DataEsito,CodiceEsito,CodiceErrore,FileAllegato,CodER,DesER) VALUES (?,?,?,?,?,?,'','')", objConnection)
+            For Each valore As Object In {ricevuta.protocollo, ricevuta.descrizioneEsito, Now, ricevuta.codiceEsito, ricevuta.idErrore, FileXML}
+                comando.Parameters.AddWithValue("?", valore)
+            Next
+            comando.ExecuteNonQuery()
+            comando = New OleDbCommand("INSERT INTO SistemaTSGestione (TipoDiOperazione,DataOperazione,CodiceFiscale,TipoDocumento,IDDocumento,PagAnticipato,IDEsito,DataPagamento) SELECT ?,?,'','File XML',0,'NO',max(ID),? FROM SistemaTSEsito", objConnection)
+            comando.Parameters.AddWithValue("?", RecuperoStringa(testo, "<FLAGOPERAZIONE>", "</FLAGOPERAZIONE>"))
+            comando.Parameters.AddWithValue("?", Now)
+            comando.Parameters.AddWithValue("?", Today)
+            comando.ExecuteNonQuery()
+            objConnection.Close()
+            If Not BackgroundWorker4.IsBusy AndAlso RichiediPDF(ricevuta.protocollo, Application.StartupPath & "\SistemaTS\Ric_" & ricevuta.protocollo & ".pdf") Then
+                Try
+                    Process.Start(Application.StartupPath & "\SistemaTS\Ric_" & ricevuta.protocollo & ".pdf")
+                Catch ex As Exception
+                    MsgBox(ex.Message)
+                End Try
+            End If
+            Return ricevuta.protocollo
+        Catch ex As Exception
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
+            If Not BackgroundWorker4.IsBusy Then MsgBox(ex.Message, MsgBoxStyle.Critical)
+            Return ""
+        End Try
+    End Function
+
+    ''' <summary>The PIN (or a code) encrypted with the public key of SanitelCF.cer (RSA, PKCS#1 v1.5), in base64.</summary>
+    Private Function CifraPinCode(ByVal PinCodeInChiaro As String) As String
+        Dim chiave As Security.Cryptography.RSACryptoServiceProvider = New Security.Cryptography.X509Certificates.X509Certificate2(Application.StartupPath & "\SanitelCF.cer").PublicKey.Key
+        Return Convert.ToBase64String(chiave.Encrypt(System.Text.Encoding.ASCII.GetBytes(PinCodeInChiaro.Trim), False))
+    End Function
+
+    ''' <summary>The PDF receipt of a protocol (RicevutaPdf730) saved as the file given; False, with a message, when it is not available.</summary>
+    Private Function RichiediPDF(ByVal Protocollo As String, ByVal FilePdf As String) As Boolean
+        Dim binding As New ServiceModel.BasicHttpBinding With {.TransferMode = ServiceModel.TransferMode.Streamed, .MessageEncoding = ServiceModel.WSMessageEncoding.Mtom, .SendTimeout = New TimeSpan(0, 1, 30)}
+        binding.Security.Mode = ServiceModel.BasicHttpSecurityMode.Transport
+        Try
+            Dim ws As New WsRicevutaPdf730.RicevutaPdf730Client(binding, New ServiceModel.EndpointAddress(Principale.EndPointPDF))
+            ws.Endpoint.Behaviors.Add(New ClasseBasicAut.BasicAuthenticationBehavior(UsernameP, PasswordP))
+            Dim risposta As WsRicevutaPdf730.datiOutput = ws.RicevutaPdf(New WsRicevutaPdf730.datiInput With {.pinCode = CifraPinCode(PinCodeP), .protocollo = Protocollo})
+            If risposta.esitoChiamata <> 0 Then
+                MsgBox("Errore durante lo scaricamento del file!", MsgBoxStyle.Exclamation)
+                Return False
+            End If
+            WriteAllBytes(FilePdf, risposta.esitiPositivi.dettagliEsito.pdf)
+            Return True
+        Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
+            Return False
+        End Try
+    End Function
+
+    Private Sub TextBox46_TextChanged(sender As Object, e As EventArgs) Handles TextBox46.TextChanged
+        ' There is something to send only once a valid file is shown.
+        Button20.Enabled = TextBox46.Text <> ""
+    End Sub
+
+    ''' <summary>The XML file at the path given, shown (in TextBox46, as on the first page) in the boxes of the page that asks.</summary>
+    Private Sub MostraFile(ByVal FileXML As String, ByVal Xml As TextBox, ByVal Scontrino As TextBox)
+        TextBox45.Text = FileXML
+        MostraXMLdaFile()
+        Try
+            ConvertiXMLinScontrino()
+        Catch ex As Exception
+            TextBox47.Text = "Documento Valido ma non riproducibile..."
+        End Try
+        Xml.Text = TextBox46.Text
+        Scontrino.Text = TextBox47.Text
+    End Sub
+
+    ' ---------------------------------------------------------------- Invio Multiplo File XML
+
+    Dim FileMultipli As New List(Of String())
+    Dim InviatiMultipli As Integer
+
+    Private Sub Button60_Click(sender As Object, e As EventArgs) Handles Button60.Click
+        FolderBrowserDialog2.ShowDialog()
+        If Not Directory.Exists(FolderBrowserDialog2.SelectedPath) Then Exit Sub
+        TextBox79.Text = FolderBrowserDialog2.SelectedPath
+        DataGridView7.Rows.Clear()
+        For Each FileXML As String In GetFiles(TextBox79.Text, "*.xml")
+            DataGridView7.Rows.Add(DataGridView7.RowCount + 1, Path.GetFileName(FileXML), FileXML, "", "")
+        Next
+    End Sub
+
+    Private Sub DataGridView7_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles DataGridView7.CellClick, DataGridView7.CellContentClick
+        If DataGridView7.CurrentRow Is Nothing Then Exit Sub
+        MostraFile(DataGridView7.CurrentRow.Cells(2).Value, TextBox80, TextBox81)
+        Dim testo As String = TextBox80.Text.ToUpper
+        For Each Dato As Object() In {New Object() {CheckBox36, "Codice Regione", "CODICEREGIONE", CodRegione}, New Object() {CheckBox37, "Codice ASL", "CODICEASL", CodASL},
+                                     New Object() {CheckBox38, "Codice SSA", "CODICESSA", CodSSA}, New Object() {CheckBox39, "P.Iva", "PIVA", PivaP}}
+            Dim Valore As String = RecuperoStringa(testo, "<" & Dato(2) & ">", "</" & Dato(2) & ">")
+            Dato(0).Text = Dato(1) & " " & Valore
+            Dato(0).Checked = Dato(3).ToUpper = Valore
+            Dato(0).ForeColor = If(Dato(0).Checked, Color.Blue, Color.Red)
+        Next
+        Label102.Text = "Operazione " & RecuperoStringa(testo, "<FLAGOPERAZIONE>", "</FLAGOPERAZIONE>")
+    End Sub
+
+    Private Sub Button61_Click(sender As Object, e As EventArgs) Handles Button61.Click
+        If OSVersion <= 5 Then
+            MsgBox("Questa Funzione Non è supportata da Windows XP !!!", MsgBoxStyle.Critical)
+            Exit Sub
+        End If
+        If Principale.TextBoxDEMO.Text = "1" Then
+            MsgBox("Nella Versione DEMO non è consentito Procedere all'invio.", MsgBoxStyle.Information)
+            Exit Sub
+        End If
+        If DataGridView7.RowCount = 0 Or BackgroundWorker4.IsBusy Then Exit Sub
+        FileMultipli.Clear()
+        For Each Riga As DataGridViewRow In DataGridView7.Rows
+            FileMultipli.Add({Riga.Cells(2).Value, ""})
+        Next
+        InviatiMultipli = 0
+        ProgressBar6.Maximum = FileMultipli.Count
+        BackgroundWorker4.RunWorkerAsync()
+        Timer5.Start()
+    End Sub
+
+    Private Sub BackgroundWorker4_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker4.DoWork
+        ' Each file that passes the schema is sent; its protocol, or why it was not sent, is kept
+        ' for the list (Timer5 shows it).
+        For Each FileXML As String() In FileMultipli
+            If Not ValidateXML(FileXML(0)) Then
+                FileXML(1) = "File XML non valido"
+            Else
+                FileXML(1) = RichiediDPFXML(FileXML(0))
+                If FileXML(1) = "" Then FileXML(1) = "Non inviato"
+            End If
+            InviatiMultipli += 1
+        Next
+    End Sub
+
+    Private Sub Timer5_Tick(sender As Object, e As EventArgs) Handles Timer5.Tick
+        ProgressBar6.Value = InviatiMultipli
+        For i As Integer = 0 To Math.Min(InviatiMultipli, DataGridView7.RowCount) - 1
+            DataGridView7.Item(3, i).Value = FileMultipli(i)(1)
+        Next
+        If Not BackgroundWorker4.IsBusy Then
+            Timer5.Stop()
+            MsgBox("Invio completato: " & InviatiMultipli & " file.", MsgBoxStyle.Information)
+        End If
+    End Sub
+
+    ' ---------------------------------------------------------------- Gestione Operazioni da File XML
+
+    Private Sub Button28_Click(sender As Object, e As EventArgs) Handles Button28.Click
+        ' The operations sent from XML files, of the kinds ticked, in the period chosen.
+        Dim Tipi As New List(Of String)
+        For Each Tipo As Object() In {New Object() {CheckBox12, "'I'"}, New Object() {CheckBox13, "'V'"}, New Object() {CheckBox15, "'C'"}, New Object() {CheckBox16, "'R'"}}
+            If Tipo(0).Checked Then Tipi.Add(Tipo(1))
+        Next
+        DataGridView4.Rows.Clear()
+        If Tipi.Count = 0 Then Exit Sub
+        Dim Dal As Date = If(RadioButton17.Checked, DateTimePicker5.Value.Date, New Date(NumericUpDown5.Value, 1, 1))
+        Dim Al As Date = If(RadioButton17.Checked, Dal.AddDays(1), Dal.AddYears(1))
+        If RadioButton19.Checked Then Dal = Date.MinValue : Al = Date.MaxValue
+        If objConnection.State = ConnectionState.Closed Then objConnection.Open()
+        Dim comando As New OleDbCommand("SELECT G.ID,G.DataOperazione,E.Protocollo,G.TipoDiOperazione,E.FileAllegato,E.Descrizione FROM SistemaTSGestione G INNER JOIN SistemaTSEsito E ON E.ID=G.IDEsito WHERE G.TipoDocumento='File XML' AND G.TipoDiOperazione IN (" & String.Join(",", Tipi) & ") AND G.DataOperazione>=? AND G.DataOperazione<? ORDER BY G.ID", objConnection)
+        comando.Parameters.AddWithValue("?", Dal)
+        comando.Parameters.AddWithValue("?", Al)
+        Dim lettore As OleDbDataReader = comando.ExecuteReader
+        Do While lettore.Read
+            DataGridView4.Rows.Add(lettore(0), lettore(1), lettore(2), Choose(InStr("IVRC", lettore(3).ToString), "Primo Invio", "Variazione", "Rimborso", "Cancellazione"), lettore(4), lettore(5), "")
+        Loop
+        lettore.Close()
+        objConnection.Close()
+    End Sub
+
+    Private Sub DataGridView4_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles DataGridView4.CellClick, DataGridView4.CellContentClick
+        If DataGridView4.CurrentRow Is Nothing Then Exit Sub
+        TextBox59.Text = ""
+        TextBox60.Text = ""
+        If File.Exists(DataGridView4.CurrentRow.Cells(4).Value) Then MostraFile(DataGridView4.CurrentRow.Cells(4).Value, TextBox49, TextBox48)
+    End Sub
+
+    Private Sub Button21_Click(sender As Object, e As EventArgs) Handles Button21.Click
+        If DataGridView4.CurrentRow Is Nothing Then Exit Sub
+        Dim FilePdf As String = Application.StartupPath & "\SistemaTS\Ric_" & DataGridView4.CurrentRow.Cells(2).Value & ".pdf"
+        If RichiediPDF(DataGridView4.CurrentRow.Cells(2).Value, FilePdf) Then
+            Try
+                Process.Start(FilePdf)
+            Catch ex As Exception
+                MsgBox(ex.Message)
+            End Try
+        End If
+    End Sub
+
+    Private Sub Button33_Click(sender As Object, e As EventArgs) Handles Button33.Click
+        ' The error details (DettaglioErrori730) of the selected protocol: the outcome, and the
+        ' rows of its CSV.
+        If DataGridView4.CurrentRow Is Nothing Then Exit Sub
+        Dim Protocollo As String = DataGridView4.CurrentRow.Cells(2).Value
+        Try
+            Dim ws As New WsDettaglioErrori.DettaglioErrori730Client("DettaglioErrori730Port", Principale.EndPointDettaglioErrori)
+            ws.Endpoint.Behaviors.Add(New ClasseBasicAut.BasicAuthenticationBehavior(UsernameP, PasswordP))
+            Dim richiesta As New WsDettaglioErrori.DettaglioErroriRequest With {.DatiInputRichiesta = New WsDettaglioErrori.datiInput With {.pinCode = CifraPinCode(PinCodeP), .protocollo = Protocollo}}
+            Dim risposta As WsDettaglioErrori.datiOutput = ws.WsDettaglioErrori_DettaglioErrori730_DettaglioErrori(richiesta).DatiOutputRichiesta
+            If risposta.esitoChiamata <> 0 Then
+                TextBox60.Text = risposta.esitiNegativi(0).codice
+                TextBox59.Text = risposta.esitiNegativi(0).descrizione
+                Exit Sub
+            End If
+            Using zip As New Compression.ZipArchive(New MemoryStream(risposta.esitiPositivi.dettagliEsito.csv))
+                Using lettore As New StreamReader(zip.Entries(0).Open())
+                    Dim Righe As String() = lettore.ReadToEnd.Split({vbCrLf, vbLf}, StringSplitOptions.RemoveEmptyEntries)
+                    TextBox60.Text = If(Righe.Length > 1, (Righe.Length - 1) & " Errori", "Nessun Errore")
+                    TextBox59.Text = String.Join(vbCrLf, Righe.Skip(1))
+                End Using
+            End Using
+        Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
+        End Try
+    End Sub
+
+    Private Sub Button67_Click(sender As Object, e As EventArgs) Handles Button67.Click
+        If DataGridView4.RowCount = 0 Then
+            MsgBox("Elenco Vuoto!", MsgBoxStyle.Exclamation)
+            Exit Sub
+        End If
+        FolderBrowserDialog1.ShowDialog()
+        If Not Directory.Exists(FolderBrowserDialog1.SelectedPath) Then Exit Sub
+        ProgressBar7.Maximum = DataGridView4.RowCount
+        ProgressBar7.Value = 0
+        Dim Pronti As Integer = 0
+        For Each Riga As DataGridViewRow In DataGridView4.Rows
+            If RichiediPDF(Riga.Cells(2).Value, FolderBrowserDialog1.SelectedPath & "\Esito_" & Riga.Cells(2).Value & ".pdf") Then Pronti += 1
+            ProgressBar7.Value += 1
+        Next
+        MsgBox("Operazione completata! PDF pronti:" & Pronti & " - NON pronti:" & (DataGridView4.RowCount - Pronti), MsgBoxStyle.Information)
+        ProgressBar7.Value = 0
+    End Sub
+
+    Private Sub Button70_Click(sender As Object, e As EventArgs) Handles Button70.Click
+        ' The files of the folder with the protocol each got, as a text file.
+        If DataGridView7.RowCount = 0 Then
+            MsgBox("Elenco Vuoto!", MsgBoxStyle.Exclamation)
+            Exit Sub
+        End If
+        FolderBrowserDialog3.ShowDialog()
+        If Not Directory.Exists(FolderBrowserDialog3.SelectedPath) Then Exit Sub
+        Dim Testo As String = "File" & vbTab & "Protocollo" & vbNewLine
+        For Each Riga As DataGridViewRow In DataGridView7.Rows
+            Testo &= Riga.Cells(1).Value & vbTab & Riga.Cells(3).Value & vbNewLine
+        Next
+        WriteAllText(FolderBrowserDialog3.SelectedPath & "\InvioMultiploXML_" & Now.ToString("yyyyMMdd_HHmmss") & ".txt", Testo)
+        MsgBox("File Creato.", MsgBoxStyle.Information)
     End Sub
 End Class

@@ -105,7 +105,8 @@ Partial Public Class SistemaTSXML
     ''' Load runs before the form is first displayed, so the working folder exists before any
     ''' control on the form can be used.
     ''' </summary>
-    Private Sub SistemaTSXML_Load(sender As Object, e As EventArgs)
+    Private Sub SistemaTSXML_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        OSVersion = Environment.OSVersion.Version.Major
         ' The folder lives next to the executable, so the process needs write access there; if
         ' creation fails, the exception is not caught here and leaves Load.
         If Not System.IO.Directory.Exists(Application.StartupPath & "\SistemaTS\") Then
@@ -119,7 +120,7 @@ Partial Public Class SistemaTSXML
     ''' Shown fires once, after the form is first displayed, so the window is already visible before
     ''' CaricaDatiProprietario runs; anything it fills stays blank until it returns.
     ''' </summary>
-    Private Sub SistemaTSXML_Shown(sender As Object, e As EventArgs)
+    Private Sub SistemaTSXML_Shown(sender As Object, e As EventArgs) Handles MyBase.Shown
         CaricaDatiProprietario()
     End Sub
 
