@@ -11,7 +11,7 @@ Imports NUnit.Framework
 Public Class SistemaTS
 
     ' The owner's Sistema TS data, as Dati Attività STS saves them.
-    Private Const Proprietario As String = "INSERT INTO SistemaTSdati (CodiceFiscale,PartitaIVA,CodiceRegione,CodiceASL,CodiceSSA,SistemaTSusername,SistemaTSpassword,PinCode) VALUES ('VRDGPP70C15F205X','01234567890','120','201','654321','UTENTE1','Parola1','1234567890')"
+    Private Const Proprietario As String = "INSERT INTO SistemaTSdati (CodiceFiscale,PartitaIVA,CodiceRegione,CodiceASL,CodiceSSA,SistemaTSusername,SistemaTSpassword,PinCode) VALUES ('VRDGPP70C15F205N','01234567890','120','201','654321','UTENTE1','Parola1','1234567890')"
 
     <Test>
     Public Sub DatiAttivitaSTSSalvaCredenzialiEOpzioni()
@@ -117,10 +117,10 @@ Public Class SistemaTS
             ' The third sale: its health card given (swiped, then SALVA TESSERA answered Yes), then exported.
             Seleziona(gestione, elenco, 2)
             Assert.AreEqual("17", Casella(gestione, "TextBox23").Text)
-            Tessera = "BNCLRA85M41F205T"
+            Tessera = "BNCLRA85M41F205C"
             CType(Casella(gestione, "Button6"), Button).PerformClick()
             CType(Casella(gestione, "Button2"), Button).PerformClick()
-            Assert.AreEqual("BNCLRA85M41F205T", elenco.Rows(2).Cells(2).Value)
+            Assert.AreEqual("BNCLRA85M41F205C", elenco.Rows(2).Cells(2).Value)
             CType(Casella(gestione, "FolderBrowserDialog1"), FolderBrowserDialog).SelectedPath = cartella
             CType(Casella(gestione, "Button18"), Button).PerformClick() ' ESPORTA SCONTRINI XLS
 
@@ -137,11 +137,11 @@ Public Class SistemaTS
             Esci(principale)
             servizio.Kill()
         End Try
-        Assert.AreEqual("BNCLRA85M41F205T", Sqlite("Database.mdb", "SELECT TesseraSanitaria FROM StoricoListaVendite WHERE IDLista=3"))
+        Assert.AreEqual("BNCLRA85M41F205C", Sqlite("Database.mdb", "SELECT TesseraSanitaria FROM StoricoListaVendite WHERE IDLista=3"))
         Dim xls As String() = Directory.GetFiles(cartella, "FileXLS_*.xls")
         Assert.AreEqual(1, xls.Length)
         Assert.AreEqual({"NumeroScontrino" & vbTab & "DataScontrino" & vbTab & "Importo" & vbTab & "Dispositivo" & vbTab & "CodiceFiscale",
-                         " 17" & vbTab & Date.Today.ToString("dd/MM/yyyy") & vbTab & "80,00" & vbTab & "2" & vbTab & "BNCLRA85M41F205T"}, File.ReadAllLines(xls(0)))
+                         " 17" & vbTab & Date.Today.ToString("dd/MM/yyyy") & vbTab & "80,00" & vbTab & "2" & vbTab & "BNCLRA85M41F205C"}, File.ReadAllLines(xls(0)))
         StringAssert.Contains("Protocollo: " & protocolli(0), File.ReadAllText(Path.Combine(Application.StartupPath, "SistemaTS", "Ric_" & protocolli(0) & ".pdf")))
         For Each p As String In protocolli
             StringAssert.Contains("Protocollo: " & p, File.ReadAllText(Path.Combine(cartella, "Esito_" & p & ".pdf")))
@@ -159,7 +159,7 @@ Public Class SistemaTS
         Dim fileXml As String = Path.Combine(cartella, "scontrino21.xml")
         File.WriteAllText(fileXml, "<?xml version=""1.0"" encoding=""UTF-8""?>" & vbCrLf & "<precompilata>" & vbCrLf &
             "<proprietario>" & vbCrLf & "<codiceRegione>120</codiceRegione>" & vbCrLf & "<codiceAsl>201</codiceAsl>" & vbCrLf & "<codiceSSA>654321</codiceSSA>" & vbCrLf &
-            "<cfProprietario>" & Cifra("VRDGPP70C15F205X") & "</cfProprietario>" & vbCrLf & "</proprietario>" & vbCrLf &
+            "<cfProprietario>" & Cifra("VRDGPP70C15F205N") & "</cfProprietario>" & vbCrLf & "</proprietario>" & vbCrLf &
             "<documentoSpesa>" & vbCrLf & "<idSpesa>" & vbCrLf & "<pIva>01234567890</pIva>" & vbCrLf & "<dataEmissione>2026-03-05</dataEmissione>" & vbCrLf &
             "<numDocumentoFiscale>" & vbCrLf & "<dispositivo>2</dispositivo>" & vbCrLf & "<numDocumento>21</numDocumento>" & vbCrLf & "</numDocumentoFiscale>" & vbCrLf & "</idSpesa>" & vbCrLf &
             "<dataPagamento>2026-03-05</dataPagamento>" & vbCrLf & "<flagOperazione>I</flagOperazione>" & vbCrLf & "<cfCittadino>" & Cifra("RSSMRA80A01H501U") & "</cfCittadino>" & vbCrLf &
@@ -225,6 +225,93 @@ Public Class SistemaTS
         Dim chiave As Security.Cryptography.RSACryptoServiceProvider = New Security.Cryptography.X509Certificates.X509Certificate2(Path.Combine(Application.StartupPath, "SanitelCF.cer")).PublicKey.Key
         Return Convert.ToBase64String(chiave.Encrypt(Text.Encoding.ASCII.GetBytes(testo), False))
     End Function
+
+    <Test>
+    Public Sub InvioDaRegistratoreDiCassaImportaDueFormatiInviaERitiraIPdf()
+        Dim servizio As Process = AvviaServizio()
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Accedi(messaggi)
+        Dim dialoghi As Timer = RispondiDialoghi()
+        Dim cartella As String = CartellaVuota()
+        Dim ieri As String = Date.Today.AddDays(-1).ToString("dd/MM/yyyy")
+        ' The journal of an RCH Touch Me as the register exports it: two receipts with a fiscal
+        ' code, one without (left out).
+        Dim rch As String = Path.Combine(cartella, "rch.txt")
+        Dim scontrino = Function(numero As String, cf As String, totale As String) _
+            "                    EURO" & vbCrLf & "OCCHIALI              " & totale & vbCrLf & "SUB-TOTALE            " & totale & vbCrLf & "TOTALE lmn            " & totale & vbCrLf &
+            "IMPONIB. 1            " & totale & vbCrLf & "   ** NON FISCALE **    " & vbCrLf & If(cf = "", "", "C.F. " & cf & vbCrLf) & "*** MATRICOLA   002" & vbCrLf & "NR." & numero & "  " & ieri & " 10:30" & vbCrLf
+        File.WriteAllText(rch, scontrino("0015", "RSSMRA80A01H501U", "120,50") & scontrino("0016", "", "8,00") & scontrino("0017", "BNCLRA85M41F205C", "30,00"))
+        Dim rotto As String = Path.Combine(cartella, "rotto.txt")
+        File.WriteAllText(rotto, File.ReadAllText(rch).Replace("SUB-TOTALE", "SUBTOTALE"))
+        ' The CSV of a Nettuna 700: the lines of one receipt.
+        Dim nettuna As String = Path.Combine(cartella, "nettuna700.csv")
+        File.WriteAllText(nettuna, "Matricola;Prezzo;Descrizione;Codice Fiscale;Data;Ora;Num.Scontrino" & vbCrLf &
+            "99001234;45,50;LENTI;VRDLGU75B12H501Y;" & ieri & ";10:30:00;21" & vbCrLf & "99001234;4,50;PANNO;VRDLGU75B12H501Y;" & ieri & ";10:30:00;21" & vbCrLf)
+        Dim protocolli As String()
+        Try
+            Sqlite("Database.mdb", Proprietario)
+            Premi(principale, "InfioDaRegistratoreDiCassaToolStripMenuItem")
+            Dim cassa As Form = Modulo("SistemaTSRegistratoreCassa")
+            Attendi(Function() cassa.Visible)
+            Dim elenco As DataGridView = Casella(cassa, "DataGridView6")
+            Dim sfoglia As OpenFileDialog = Casella(cassa, "OpenFileDialog3")
+            Dim importa = Sub(registratore As String, file As String)
+                              CType(Casella(cassa, "ComboBox4"), ComboBox).SelectedItem = registratore
+                              sfoglia.FileName = file
+                              CType(Casella(cassa, "Button22"), Button).PerformClick() ' SELEZIONA FILE: the format checked
+                              If Casella(cassa, "TextBox50").Text = "" Then Exit Sub
+                              CType(Casella(cassa, "Button24"), Button).PerformClick() ' IMPORTA I DATI DAL FILE
+                              AttendiLavoro(Casella(cassa, "BackgroundWorker1"), 600)
+                          End Sub
+            importa("RCH Touch Me", rotto)
+            Assert.AreEqual("File non conforme al formato.", messaggi.Last())
+            importa("Nettuna 700", nettuna)
+            StringAssert.StartsWith("Totale Scontrini Inseriti  : 1", messaggi.Last())
+            importa("RCH Touch Me", rch)
+            StringAssert.StartsWith("Totale Scontrini Inseriti  : 2", messaggi.Last())
+            CType(Casella(cassa, "Button25"), Button).PerformClick() ' CERCA / AGGIORNA ELENCO
+            Assert.AreEqual("Documenti trovati : 2", messaggi.Last())
+
+            ' The second receipt's device corrected (MODIFICA, answered Yes).
+            Seleziona(cassa, elenco, 1)
+            Casella(cassa, "TextBox66").Text = "3"
+            CType(Casella(cassa, "Button37"), Button).PerformClick()
+            Assert.AreEqual("002|3", String.Join("|", elenco.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells(4).Value)))
+
+            ' INVIA TUTTI: the demo check refuses here; what the button runs behind it (its background work).
+            messaggi.Clear()
+            CType(Casella(cassa, "Button23"), Button).PerformClick()
+            Assert.AreEqual("Nella Versione DEMO non è consentito Procedere all'invio.", messaggi.Last())
+            Esegui(cassa, "InvioMultiploDaListaCassa")
+            StringAssert.Contains("Documenti Trasmessi 2", messaggi.Last())
+            CType(Casella(cassa, "Button25"), Button).PerformClick()
+            Assert.AreEqual({"Inoltrato", "Inoltrato"}, elenco.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells(6).Value).ToArray())
+            protocolli = elenco.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(8).Value)).ToArray()
+
+            ' RICHIEDI RICEVUTA PDF of the first (behind the internet check), SCARICA TUTTI I PDF, ESPORTA ELENCO XLS.
+            Seleziona(cassa, elenco, 0)
+            Esegui(cassa, "RichiediDPFRichiestaRCH")
+            CType(Casella(cassa, "FolderBrowserDialog1"), FolderBrowserDialog).SelectedPath = cartella
+            CType(Casella(cassa, "Button67"), Button).PerformClick()
+            Assert.AreEqual("Operazione completata! PDF pronti:2 - NON pronti:0", messaggi.Last())
+            CType(Casella(cassa, "FolderBrowserDialog2"), FolderBrowserDialog).SelectedPath = cartella
+            CType(Casella(cassa, "Button47"), Button).PerformClick()
+        Finally
+            dialoghi.Stop()
+            Esci(principale)
+            servizio.Kill()
+        End Try
+        Assert.AreEqual("RSSMRA80A01H501U|15|002|120.5|1" & vbLf & "BNCLRA85M41F205C|17|3|30.0|1",
+                        Sqlite("Database.mdb", "SELECT CodiceFiscale,NumeroDocumento,NumeroDispositivo,TotaleLMN,Inviato FROM StoricoTempRCHTouchMe ORDER BY NumeroDocumento"))
+        Assert.AreEqual("VRDLGU75B12H501Y|21|234|50.0|0", Sqlite("Database.mdb", "SELECT CodiceFiscale,NumeroDocumento,NumeroDispositivo,TotaleLMN,Inviato FROM StoricoTempNettuna700"))
+        ' The stand-in received each receipt as its own file.
+        For Each p As String In protocolli
+            StringAssert.Contains("documenti=1", File.ReadAllText(Path.Combine(Application.StartupPath, "SistemaTSServizio", "archivio", p, "invio.txt")))
+            StringAssert.Contains("Protocollo: " & p, File.ReadAllText(Path.Combine(cartella, "Esito_" & p & ".pdf")))
+        Next
+        StringAssert.Contains("Protocollo: " & protocolli(0), File.ReadAllText(Path.Combine(Application.StartupPath, "SistemaTS", "Ric_" & protocolli(0) & ".pdf")))
+        StringAssert.Contains(vbTab & protocolli(1) & vbTab, File.ReadAllText(Directory.GetFiles(cartella, "ElencoXLS_*.xls").Single()))
+    End Sub
 
     ' The Sistema TS stand-in started on https://localhost:8730, its archive empty, with the key pair
     ' that "setup" makes; SanitelCF.cer is put in the program's folder, as the program downloads it.

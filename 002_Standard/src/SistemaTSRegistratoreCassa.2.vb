@@ -13,7 +13,7 @@ Partial Public Class SistemaTSRegistratoreCassa
     Dim CodSSA As String
     Dim CodFiscP As String
     Dim PivaP As String
-    Dim RagSociale As String
+    Dim RagSociale As String = ""
     Dim Indirizzo As String
     Dim Nciv As String
     Dim CAP As String

@@ -434,53 +434,87 @@ Partial Public Class SistemaTSRegistratoreCassa
     End Sub
 
     Private Sub CaricaFileIxvero(ByVal percorsofile As String)
+        ' Fatture XLS: one invoice a row (A number, B date, C fiscal code, D amount, E name), read
+        ' as the Scontrini XLS file is; rows without a 16-character fiscal code, a date or a numeric
+        ' amount are left out. Invoices go as device 1, as the other invoices sent.
+        Dim xlApp As Object = CreateObject("Excel.Application")
+        Dim xlWb As Object = xlApp.Workbooks.Open(percorsofile)
+        Dim xlSheet As Object = xlWb.Worksheets(1)
+        Dim r As Integer = 1
+        Do While xlSheet.Cells(r, 1).Value IsNot Nothing
+            Dim CodiceFiscale As String = xlSheet.Cells(r, 3).Value & ""
+            Dim Importo As String = xlSheet.Cells(r, 4).Value & ""
+            If CodiceFiscale.Length = 16 AndAlso IsNumeric(Importo.Replace(",", "")) AndAlso IsDate(xlSheet.Cells(r, 2).Value) Then
+                InserisciScontrinodaFile(CodiceFiscale, xlSheet.Cells(r, 1).Value & "", "1", Importo, CDate(xlSheet.Cells(r, 2).Value))
+            End If
+            r += 1
+        Loop
+        xlWb.close()
+        xlApp.quit()
+        FineImportazione()
     End Sub
 
     Private Sub CaricaFileDaBigIITouch(ByVal percorsofile As String)
+        CaricaGiornale(percorsofile, "                            EURO", "TOTALE EURO", "Numero dello scontrino fiscale", "C.F.", "Cassa")
     End Sub
 
     Private Sub CaricaFileDaNettuna700daSD(ByVal percorsofile As String)
+        CaricaGiornale(percorsofile, "MATR.", "TOTALE EURO", "N.SCONTR.FISC", "C.F.", "MATR.")
     End Sub
 
     Private Sub CaricaFileDaNettuna700(ByVal percorsofile As String)
+        CaricaDaTabellaTemp(percorsofile, "Nettuna700Temp", AddressOf TravasaInDatabaseNettuna700)
     End Sub
 
     Private Sub CaricaFileDaNettuna300TXT(ByVal percorsofile As String)
+        CaricaGiornale(percorsofile, "t_fiscale", "TOTALE EURO", "N.SCONTR.FISCALE", "C.F.", "CASSA")
     End Sub
 
     Private Sub CaricaFileDaWINCORNIXDORFLINK(ByVal percorsofile As String)
+        CaricaGiornale(percorsofile, "EURO", "TOTALE ", "N.", "CF. ", "LK")
     End Sub
 
     Private Sub CaricaFileDaNettuna250(ByVal percorsofile As String)
+        CaricaGiornale(percorsofile, "t_fiscale", "TOTALE EURO", "N.SCONTR.FISCALE", "C.F.", "CASSA")
     End Sub
 
     Private Sub CaricaFileDaNettuna3000(ByVal percorsofile As String)
+        CaricaDaTabellaTemp(percorsofile, "Nettuna3000Temp", AddressOf TravasaInDatabaseNettuna3000)
     End Sub
 
     Private Sub CaricaFileDaChicago3i(ByVal percorsofile As String)
+        CaricaGiornale(percorsofile, "                    EURO", "TOTALE EURO", "SF", "CODICE FISCALE CLIENTE", "IDT CR")
     End Sub
 
     Private Sub CaricaFileDaNettunaJet(ByVal percorsofile As String)
+        CaricaDaTabellaTemp(percorsofile, "NettunaJetTemp", AddressOf TravasaInDatabaseNettunaJet)
     End Sub
 
     Private Sub CaricaFileDaNettuna600(ByVal percorsofile As String)
+        CaricaDaTabellaTemp(percorsofile, "Nettuna600Temp", AddressOf TravasaInDatabaseNettuna600)
     End Sub
 
     Private Sub CaricaFileDaNettuna600TXT(ByVal percorsofile As String)
+        CaricaGiornale(percorsofile, "t_fiscale", "TOTALE EURO", "N.SCONTR.FISCALE", "C.F.", "CASSA")
     End Sub
 
     Private Sub CaricaFileDaNettuna7000(ByVal percorsofile As String)
+        CaricaDaTabellaTemp(percorsofile, "Nettuna7000Temp", AddressOf TravasaInDatabaseNettuna7000)
     End Sub
 
     Private Sub CaricaFileDaCorisTechzero5(ByVal percorsofile As String)
+        CaricaGiornale(percorsofile, "                    EURO", "TOTALE lmn", "N.", "C.F.", "*** ")
     End Sub
 
     Private Sub CaricaFileDaNettuna7000p(ByVal percorsofile As String)
+        CaricaDaTabellaTemp(percorsofile, "Nettuna7000Temp", AddressOf TravasaInDatabaseNettuna7000)
     End Sub
 
     Private Sub CaricaFileDaNettuna7000pTXT(ByVal percorsofile As String)
+        CaricaGiornale(percorsofile, "DOCUMENTO COMMERCIALE", "TOTALE COMPLESSIVO", "DOCUMENTO NUMERO", "C.F. Cliente", "t_fiscale")
     End Sub
 
     Private Sub CaricaFileDaSARENAXTX(ByVal percorsofile As String)
+        CaricaGiornale(percorsofile, "                    EURO", "TOTALE EURO", "SCONTRINO N.", "C.F.", "MATRICOLA")
     End Sub
 End Class

@@ -19,8 +19,8 @@ Partial Public Class SistemaTSRegistratoreCassa
     Dim opzionale2 As String
     Dim opzionale3 As String
     Dim sProtocollo As String
-    Public sTestEndPointDettaglio As String
-    Public OKEndoPointInvio As String
+    Public sTestEndPointDettaglio As String = Principale.EndPointDettaglioErrori
+    Public OKEndoPointInvio As String = Principale.EndPointInvio
     Dim OSVersion As Integer
 
     Public Function RecuperaDettaglioErroreCassa(ByVal nroProtocollo As String) As String

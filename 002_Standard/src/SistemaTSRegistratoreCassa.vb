@@ -298,7 +298,8 @@ Partial Public Class SistemaTSRegistratoreCassa
         End Try
     End Sub
 
-    Private Sub SistemaTSRegistratoreCassa_Load(sender As Object, e As EventArgs)
+    Private Sub SistemaTSRegistratoreCassa_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        OSVersion = Environment.OSVersion.Version.Major
         ' The working folder lives under the executable's folder, so the process needs write
         ' access there. CreateDirectory would also succeed if the folder already existed, so the
         ' Exists check only skips that call.
@@ -316,7 +317,7 @@ Partial Public Class SistemaTSRegistratoreCassa
         TABMicrelecEdoplus()
     End Sub
 
-    Private Sub SistemaTSRegistratoreCassa_Shown(sender As Object, e As EventArgs)
+    Private Sub SistemaTSRegistratoreCassa_Shown(sender As Object, e As EventArgs) Handles MyBase.Shown
         ' Owner data, the year and the register list are loaded in Shown rather than Load. This
         ' runs after Load has ensured the per-register tables exist.
         CaricaDatiProprietario()
