@@ -313,6 +313,117 @@ Public Class SistemaTS
         StringAssert.Contains(vbTab & protocolli(1) & vbTab, File.ReadAllText(Directory.GetFiles(cartella, "ElencoXLS_*.xls").Single()))
     End Sub
 
+    <Test>
+    Public Sub StoricoListaVenditeCercaCorreggeStampaEGeneraLaRicevuta()
+        Dim stampe As String = Path.Combine(Application.StartupPath, "StampeStorico")
+        If Directory.Exists(stampe) Then Directory.Delete(stampe, True)
+        EseguiStub("print", "setup", """" & stampe & """")
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Accedi(messaggi)
+        Dim dialoghi As Timer = RispondiDialoghi()
+        Dim anteprima As Timer = StampaAnteprime()
+        Dim ricevuta As Form
+        Try
+            Sqlite("Database.mdb", Proprietario)
+            Sqlite("Database.mdb", "INSERT INTO DatiFatture (ID,Nome,Via,N,CAP,Citta,Stato,Piva) VALUES (1,'Ottica Rossi','Via Roma','1','00100','Roma','Italia','01234567890')")
+            Sqlite("Database.mdb", "INSERT INTO Materiale (Nome,CodInterno,Merce,IVAconsigliata) VALUES ('Occhiali','OCC01',0,'22')")
+            For Each vendita As String In {"1,'Occhiali da vista',1,120.5,'15'", "1,'Liquido',2,8,'15'", "2,'Lenti a contatto',3,15,'16'"}
+                Sqlite("Database.mdb", "INSERT INTO StoricoListaVendite (IDLista,Descrizione,Qta,PrezzoUnitario,NumScontrino,IDMerce,CodiceInterno,CH,IVA,DataLista,ModPag,IDCliente,TesseraSanitaria,TipoSpesa,NumeroCassa) VALUES (" &
+                       vendita & ",0,'OCC01','S','22',date('now','localtime'),'Contanti',0,'','AD','2')")
+            Next
+            Premi(principale, "StoricoVenditeToolStripMenuItem")
+            Dim storico As Form = Modulo("StoricoListaVendite")
+            CType(Casella(storico, "DateTimePicker1"), DateTimePicker).Value = Date.Today.AddDays(-7)
+            CType(Casella(storico, "DateTimePicker2"), DateTimePicker).Value = Date.Today
+            CType(Casella(storico, "Button4"), Button).PerformClick() ' CERCA
+            Dim vendite As DataGridView = Casella(storico, "DataGridView0")
+            Assert.AreEqual({"15", "16"}, vendite.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells(2).Value).ToArray())
+            Seleziona(storico, vendite, 0)
+            Dim righe As DataGridView = Casella(storico, "DataGridView1")
+            Assert.AreEqual(2, righe.RowCount)
+            ' The TS fields: the health card swiped and saved, the cash register, one line's expense type.
+            CType(Casella(storico, "Button6"), Button).PerformClick()
+            CType(Casella(storico, "Button2"), Button).PerformClick()
+            Casella(storico, "TextBox21").Text = "3"
+            CType(Casella(storico, "Button10"), Button).PerformClick()
+            Seleziona(storico, righe, 1)
+            Casella(storico, "ComboBox1").Text = "AA"
+            CType(Casella(storico, "Button3"), Button).PerformClick()
+            ' Anteprima di Stampa, printed from the preview.
+            CType(Casella(storico, "Button15"), Button).PerformClick()
+            ' Genera Ricevuta Fiscale: what the form hands InsRicevutaFiscale.
+            CType(Casella(storico, "Button5"), Button).PerformClick()
+            ricevuta = Modulo("InsRicevutaFiscale")
+            Assert.AreEqual("15", Casella(ricevuta, "TextBox23").Text)
+            Assert.AreEqual("Contanti", Casella(ricevuta, "ComboBox4").Text)
+            ' Apri Invio Sistema TS.
+            CType(Casella(storico, "Button7"), Button).PerformClick()
+            Assert.IsTrue(Modulo("SistemaTSGestione").Visible)
+        Finally
+            anteprima.Stop()
+            dialoghi.Stop()
+            Esci(principale)
+        End Try
+        Assert.AreEqual("RSSMRA80A01H501U|3|AD" & vbLf & "RSSMRA80A01H501U|3|AA" & vbLf & "|2|AD",
+                        Sqlite("Database.mdb", "SELECT TesseraSanitaria,NumeroCassa,TipoSpesa FROM StoricoListaVendite ORDER BY ID"))
+        Attendi(Function() Directory.Exists(stampe) AndAlso Directory.GetFiles(stampe, "*.pdf", SearchOption.AllDirectories).Any(Function(f) New FileInfo(f).Length > 0))
+    End Sub
+
+    <Test>
+    Public Sub zStoricoListaVenditeCercaECorreggeSuMariaDB()
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Accedi(messaggi)
+        Dim dialoghi As Timer = RispondiDialoghi()
+        Dim server As String = "Data Source=127.0.0.1;Database=contabilita;User=ottica;Password=ottica;"
+        Try
+            PassaAMySql(principale)
+            Using cn As New MySql.Data.MySqlClient.MySqlConnection(server)
+                cn.Open()
+                Call New MySql.Data.MySqlClient.MySqlCommand("INSERT INTO StoricoListaVendite (IDLista,IDMerce,Descrizione,Qta,PrezzoUnitario,CodiceInterno,CH,IVA,DataLista,ModPag,NumScontrino,IDCliente,TesseraSanitaria,TipoSpesa,NumeroCassa) VALUES " &
+                    "(7,0,'Occhiali da sole',1,99.9,'OCC02','S','22',CURDATE(),'Bancomat','31',0,'','AD','2'),(8,0,'Lenti',2,40,'LEN01','S','22',CURDATE(),'Contanti','32',0,'','AD','2')", cn).ExecuteNonQuery()
+            End Using
+            Premi(principale, "StoricoVenditeToolStripMenuItem")
+            Dim storico As Form = Modulo("zStoricoListaVendite")
+            CType(Casella(storico, "DateTimePicker1"), DateTimePicker).Value = Date.Today.AddDays(-7)
+            CType(Casella(storico, "DateTimePicker2"), DateTimePicker).Value = Date.Today
+            Casella(storico, "TextBox1").Text = "Lenti"
+            CType(Casella(storico, "Button4"), Button).PerformClick() ' CERCA, the sales with "Lenti"
+            Dim vendite As DataGridView = Casella(storico, "DataGridView0")
+            Assert.AreEqual(1, vendite.RowCount)
+            Seleziona(storico, vendite, 0)
+            Assert.AreEqual("Lenti", CType(Casella(storico, "DataGridView1"), DataGridView).Rows(0).Cells(1).Value)
+            CType(Casella(storico, "Button6"), Button).PerformClick()
+            CType(Casella(storico, "Button2"), Button).PerformClick()
+            Casella(storico, "TextBox23").Text = "33"
+            CType(Casella(storico, "Button1"), Button).PerformClick()
+            Assert.AreEqual("33", vendite.Rows(0).Cells(2).Value)
+        Finally
+            dialoghi.Stop()
+            Esci(principale)
+        End Try
+        Using cn As New MySql.Data.MySqlClient.MySqlConnection(server)
+            cn.Open()
+            Assert.AreEqual("RSSMRA80A01H501U|33", New MySql.Data.MySqlClient.MySqlCommand("SELECT concat(TesseraSanitaria,'|',NumScontrino) FROM StoricoListaVendite WHERE IDLista=8", cn).ExecuteScalar())
+        End Using
+    End Sub
+
+    ' A timer that prints each print preview the program opens, from the preview's own Stampa
+    ' button, then closes it, as a user does (the printer stand-in turns the job into a PDF).
+    Private Function StampaAnteprime() As Timer
+        Dim timer As New Timer With {.Interval = 100}
+        AddHandler timer.Tick, Sub()
+                                   For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                                       If f.GetType().Name = "PrintPreviewDialog" AndAlso f.Visible Then
+                                           Dim pulsanti As ToolStripItemCollection = f.Controls.OfType(Of ToolStrip)().Single().Items
+                                           pulsanti("Stampa").PerformClick()
+                                           pulsanti("Chiudi").PerformClick()
+                                       End If
+                                   Next
+                               End Sub
+        timer.Start()
+        Return timer
+    End Function
+
     ' The Sistema TS stand-in started on https://localhost:8730, its archive empty, with the key pair
     ' that "setup" makes; SanitelCF.cer is put in the program's folder, as the program downloads it.
     Private Function AvviaServizio() As Process

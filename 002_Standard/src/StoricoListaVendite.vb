@@ -341,7 +341,7 @@ ErrorHandlerLoss:
 
         If Ok > 0 Then
             ' Fields are read by position, so this depends on the column order of
-            ' StoricoListaVendite: 2 line ID, 3-8 description to IVA, 10 payment mode, 12 client
+            ' StoricoListaVendite: 0 line ID, 3-8 description to IVA, 10 payment mode, 12 client
             ' ID, 13 health card, 14 expense type, 15 till number.
             SQLString = "SELECT * FROM StoricoListaVendite WHERE IDLista=" & Dett
             MyCommand = New OleDbCommand(SQLString, objConnection)
@@ -356,7 +356,7 @@ ErrorHandlerLoss:
                 TesseraSanitaria = MyDataReader(13).ToString
                 NumeroCassa = MyDataReader(15)
 
-                DataGridView1.Rows(KK).Cells(0).Value = MyDataReader(2)
+                DataGridView1.Rows(KK).Cells(0).Value = MyDataReader(0)
 
                 DataGridView1.Rows(KK).Cells(1).Value = MyDataReader(3)
                 DataGridView1.Rows(KK).Cells(2).Value = MyDataReader(4)
@@ -1264,6 +1264,14 @@ ErrorHandlerLoss:
         SistemaTSGestione.Close()
         SistemaTSGestione.MdiParent = Principale
         SistemaTSGestione.Show()
+    End Sub
+
+    ''' <summary>
+    ''' The line clicked is the single expense Button3 changes (its ID in TextBox4), its type shown.
+    ''' </summary>
+    Private Sub DataGridView1_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles DataGridView1.CellClick
+        TextBox4.Text = DataGridView1.Item(0, DataGridView1.CurrentRow.Index).Value
+        ComboBox1.Text = DataGridView1.Item(8, DataGridView1.CurrentRow.Index).Value & ""
     End Sub
 
 End Class

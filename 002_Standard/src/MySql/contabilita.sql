@@ -765,6 +765,28 @@ CREATE TABLE IF NOT EXISTS `SMTP` (
 
 -- Table01-Table20 share one layout: 0 ID, 1 CODICE, 2-21 CampoA1-20, 22-24 CampoV1-3, 25-29 CampoN1-5, 30-34 CampoD1-5,
 -- 35-38 Note1-4, 39-42 Data01-04 (Table20 and Table09 are read by position up to 38 and 39).
+-- The sales history (zStoricoListaVendite) with the columns the Access upgrade adds after the first
+-- ten (payment mode, receipt number, client, health card, expense type, cash register), which the
+-- remote upgrade does not add.
+CREATE TABLE IF NOT EXISTS `StoricoListaVendite` (
+  `ID`               INT NOT NULL AUTO_INCREMENT PRIMARY KEY,
+  `IDLista`          INT,
+  `IDMerce`          INT,
+  `Descrizione`      VARCHAR(255),
+  `Qta`              INT,
+  `PrezzoUnitario`   DOUBLE,
+  `CodiceInterno`    VARCHAR(255),
+  `CH`               TEXT,
+  `IVA`              TEXT,
+  `DataLista`        DATE,
+  `ModPag`           VARCHAR(255),
+  `NumScontrino`     VARCHAR(255),
+  `IDCliente`        INT,
+  `TesseraSanitaria` VARCHAR(255),
+  `TipoSpesa`        VARCHAR(255),
+  `NumeroCassa`      VARCHAR(255)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
 CREATE TABLE IF NOT EXISTS `Table01` (`ID` INT NOT NULL AUTO_INCREMENT PRIMARY KEY, `CODICE` VARCHAR(255), `CampoA1` VARCHAR(255), `CampoA2` VARCHAR(255), `CampoA3` VARCHAR(255), `CampoA4` VARCHAR(255), `CampoA5` VARCHAR(255), `CampoA6` VARCHAR(255), `CampoA7` VARCHAR(255), `CampoA8` VARCHAR(255), `CampoA9` VARCHAR(255), `CampoA10` VARCHAR(255), `CampoA11` VARCHAR(255), `CampoA12` VARCHAR(255), `CampoA13` VARCHAR(255), `CampoA14` VARCHAR(255), `CampoA15` VARCHAR(255), `CampoA16` VARCHAR(255), `CampoA17` VARCHAR(255), `CampoA18` VARCHAR(255), `CampoA19` VARCHAR(255), `CampoA20` VARCHAR(255), `CampoV1` DOUBLE, `CampoV2` DOUBLE, `CampoV3` DOUBLE, `CampoN1` INT, `CampoN2` INT, `CampoN3` INT, `CampoN4` INT, `CampoN5` INT, `CampoD1` DOUBLE, `CampoD2` DOUBLE, `CampoD3` DOUBLE, `CampoD4` DOUBLE, `CampoD5` DOUBLE, `Note1` VARCHAR(255), `Note2` VARCHAR(255), `Note3` VARCHAR(255), `Note4` VARCHAR(255), `Data01` DATE, `Data02` DATE, `Data03` DATE, `Data04` DATE) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
 CREATE TABLE IF NOT EXISTS `Table02` (`ID` INT NOT NULL AUTO_INCREMENT PRIMARY KEY, `CODICE` VARCHAR(255), `CampoA1` VARCHAR(255), `CampoA2` VARCHAR(255), `CampoA3` VARCHAR(255), `CampoA4` VARCHAR(255), `CampoA5` VARCHAR(255), `CampoA6` VARCHAR(255), `CampoA7` VARCHAR(255), `CampoA8` VARCHAR(255), `CampoA9` VARCHAR(255), `CampoA10` VARCHAR(255), `CampoA11` VARCHAR(255), `CampoA12` VARCHAR(255), `CampoA13` VARCHAR(255), `CampoA14` VARCHAR(255), `CampoA15` VARCHAR(255), `CampoA16` VARCHAR(255), `CampoA17` VARCHAR(255), `CampoA18` VARCHAR(255), `CampoA19` VARCHAR(255), `CampoA20` VARCHAR(255), `CampoV1` DOUBLE, `CampoV2` DOUBLE, `CampoV3` DOUBLE, `CampoN1` INT, `CampoN2` INT, `CampoN3` INT, `CampoN4` INT, `CampoN5` INT, `CampoD1` DOUBLE, `CampoD2` DOUBLE, `CampoD3` DOUBLE, `CampoD4` DOUBLE, `CampoD5` DOUBLE, `Note1` VARCHAR(255), `Note2` VARCHAR(255), `Note3` VARCHAR(255), `Note4` VARCHAR(255), `Data01` DATE, `Data02` DATE, `Data03` DATE, `Data04` DATE) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
 CREATE TABLE IF NOT EXISTS `Table03` (`ID` INT NOT NULL AUTO_INCREMENT PRIMARY KEY, `CODICE` VARCHAR(255), `CampoA1` VARCHAR(255), `CampoA2` VARCHAR(255), `CampoA3` VARCHAR(255), `CampoA4` VARCHAR(255), `CampoA5` VARCHAR(255), `CampoA6` VARCHAR(255), `CampoA7` VARCHAR(255), `CampoA8` VARCHAR(255), `CampoA9` VARCHAR(255), `CampoA10` VARCHAR(255), `CampoA11` VARCHAR(255), `CampoA12` VARCHAR(255), `CampoA13` VARCHAR(255), `CampoA14` VARCHAR(255), `CampoA15` VARCHAR(255), `CampoA16` VARCHAR(255), `CampoA17` VARCHAR(255), `CampoA18` VARCHAR(255), `CampoA19` VARCHAR(255), `CampoA20` VARCHAR(255), `CampoV1` DOUBLE, `CampoV2` DOUBLE, `CampoV3` DOUBLE, `CampoN1` INT, `CampoN2` INT, `CampoN3` INT, `CampoN4` INT, `CampoN5` INT, `CampoD1` DOUBLE, `CampoD2` DOUBLE, `CampoD3` DOUBLE, `CampoD4` DOUBLE, `CampoD5` DOUBLE, `Note1` VARCHAR(255), `Note2` VARCHAR(255), `Note3` VARCHAR(255), `Note4` VARCHAR(255), `Data01` DATE, `Data02` DATE, `Data03` DATE, `Data04` DATE) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
