@@ -157,39 +157,69 @@ Public Class Marketing
         Dim principale As Standard.Principale = Accedi(messaggi)
         Dim pdf As String()
         Try
-            Sqlite("Database.mdb", "INSERT INTO OfferteVolantini (CodiceOfferta,Titolo,Titolo1,Codice1,prezz1,Titolo2,Codice2,prezz2,Titolo3,Codice3,prezz3,imgO,noteO) VALUES " &
-                   "('10001','Montatura Rossa','Montatura Rossa','8001',49.9,'','',0,'','',0,'',''),('10002','Lenti a contatto','Lenti a contatto','8002',19.5,'','',0,'','',0,'','')")
-            Sqlite("Database.mdb", "INSERT INTO DatiFatture (ID,Nome) VALUES (0,'Ottica Prova')") ' the shop's name heads the print
-            Premi(principale, "NuovoVolantinoToolStripMenuItem")
-            Dim volantino As Form = Modulo("NuovoVolantino")
-            CType(Casella(volantino, "Button4"), Button).PerformClick()
-            Dim offerte As DataGridView = Casella(volantino, "DataGridView1")
-            Assert.AreEqual(2, offerte.Rows.Count)
-            For i As Integer = 0 To 1
-                offerte.CurrentCell = offerte.Rows(i).Cells(1)
-                CType(Casella(volantino, "Button2"), Button).PerformClick()
-            Next
-            CType(Casella(volantino, "Button23"), Button).PerformClick() ' blank box
-            Casella(volantino, "TextBox3").Text = "Autunno"
-            Casella(volantino, "TextBox4").Text = "AUT1"
-            Casella(volantino, "TextBox14").Text = "Offerte d'autunno"
-            CType(Casella(volantino, "DateTimePicker2"), DateTimePicker).Value = New Date(2030, 11, 30)
-            CType(Casella(volantino, "Button1"), Button).PerformClick()
-            Assert.AreEqual("10001|Autunno|AUT1|Offerte d'autunno", Sqlite("Database.mdb", "SELECT Protocollo,nome,codice,Titolo FROM VolantiniTot"))
-            Assert.AreEqual("10001|Montatura Rossa|49.9" & vbLf & "10002|Lenti a contatto|19.5" & vbLf & "VUOTO||0.0", Sqlite("Database.mdb", "SELECT CodiceOfferta,Titolo,prezz1 FROM ContenutoVolantini WHERE Protocollo='10001' ORDER BY ID"))
-
-            Dim elenco As DataGridView = Casella(volantino, "DataGridView8")
-            elenco.CurrentCell = elenco.Rows(0).Cells(1)
-            volantino.GetType().GetMethod("DataGridView8_CellDoubleClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(volantino, {elenco, New DataGridViewCellEventArgs(1, 0)})
-            Assert.AreEqual(3, CType(Casella(volantino, "DataGridView7"), DataGridView).Rows.Count)
-            Chiama(volantino, "PictureBox2_Click") ' the first layout
-            pdf = StampaPdf(Sub() CType(Casella(volantino, "Button10"), Button).PerformClick())
+            Sqlite("Database.mdb", "INSERT INTO OfferteVolantini " & OfferteDelVolantino & ";INSERT INTO DatiFatture (ID,Nome) VALUES (0,'Ottica Prova')")
+            pdf = StampaVolantino(principale, "NuovoVolantino")
         Finally
             Esci(principale)
         End Try
         Assert.AreEqual(1, pdf.Length, String.Join(" / ", messaggi))
         Assert.AreEqual("Volantino Salvato", messaggi(0))
+        Assert.AreEqual("10001|Autunno|AUT1|Offerte d'autunno|2030-11-30", Sqlite("Database.mdb", "SELECT Protocollo,nome,codice,Titolo,date(Validità) FROM VolantiniTot"))
+        Assert.AreEqual("10001|Montatura Rossa|49.9" & vbLf & "10002|Lenti a contatto|19.5" & vbLf & "VUOTO||0.0", Sqlite("Database.mdb", "SELECT CodiceOfferta,Titolo,prezz1 FROM ContenutoVolantini WHERE Protocollo='10001' ORDER BY ID"))
     End Sub
+
+    ' The same on MariaDB with zNuovoVolantino: the offers and the flyer on the remote database.
+    <Test>
+    Public Sub NuovoVolantinoSalvaEStampaSuMySql()
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Dim pdf As String()
+        Try
+            PassaAMySql(principale)
+            messaggi.Clear()
+            MySqlEsegui("INSERT INTO OfferteVolantini " & OfferteDelVolantino & ";INSERT INTO DatiFatture (ID,Nome) VALUES (0,'Ottica Prova')")
+            pdf = StampaVolantino(principale, "zNuovoVolantino")
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual(1, pdf.Length, String.Join(" / ", messaggi))
+        Assert.AreEqual("Volantino Salvato", messaggi(0))
+        Assert.AreEqual("10001|Autunno|AUT1|Offerte d'autunno|2030-11-30", MySqlLeggi("SELECT CONCAT_WS('|',Protocollo,nome,codice,Titolo,Validità) FROM VolantiniTot"))
+        Assert.AreEqual("10001|Montatura Rossa|49.9;10002|Lenti a contatto|19.5;VUOTO||0", MySqlLeggi("SELECT GROUP_CONCAT(CONCAT_WS('|',CodiceOfferta,Titolo,prezz1) ORDER BY ID SEPARATOR ';') FROM ContenutoVolantini WHERE Protocollo='10001'"))
+    End Sub
+
+    ' Two offers, as Gestione Offerte saves them, and the shop's name that heads the print.
+    Private Const OfferteDelVolantino As String = "(CodiceOfferta,Titolo,Titolo1,Codice1,prezz1,Titolo2,Codice2,prezz2,Titolo3,Codice3,prezz3,imgO,noteO) VALUES " &
+        "('10001','Montatura Rossa','Montatura Rossa','8001',49.9,'','',0,'','',0,'',''),('10002','Lenti a contatto','Lenti a contatto','8002',19.5,'','',0,'','',0,'','')"
+
+    ' Gestione Volantini opened from its menu item (nome: the form the mode opens), the two offers
+    ' put in a flyer with a blank box and saved, the flyer picked in the print list and printed in
+    ' the first layout; the PDF files the print became.
+    Private Shared Function StampaVolantino(ByVal principale As Form, ByVal nome As String) As String()
+        Premi(principale, "NuovoVolantinoToolStripMenuItem")
+        Dim volantino As Form = Modulo(nome)
+        CType(Casella(volantino, "Button4"), Button).PerformClick()
+        Dim offerte As DataGridView = Casella(volantino, "DataGridView1")
+        Assert.AreEqual(2, offerte.Rows.Count)
+        For i As Integer = 0 To 1
+            offerte.CurrentCell = offerte.Rows(i).Cells(1)
+            CType(Casella(volantino, "Button2"), Button).PerformClick()
+        Next
+        CType(Casella(volantino, "Button23"), Button).PerformClick() ' blank box
+        Casella(volantino, "TextBox3").Text = "Autunno"
+        Casella(volantino, "TextBox4").Text = "AUT1"
+        Casella(volantino, "TextBox14").Text = "Offerte d'autunno"
+        CType(Casella(volantino, "DateTimePicker2"), DateTimePicker).Value = New Date(2030, 11, 30)
+        CType(Casella(volantino, "Button1"), Button).PerformClick()
+
+        Dim elenco As DataGridView = Casella(volantino, "DataGridView8")
+        Assert.AreEqual(1, elenco.Rows.Count)
+        elenco.CurrentCell = elenco.Rows(0).Cells(1)
+        Evento(elenco, "OnCellDoubleClick", New DataGridViewCellEventArgs(1, 0))
+        Assert.AreEqual(3, CType(Casella(volantino, "DataGridView7"), DataGridView).Rows.Count)
+        Evento(Casella(volantino, "PictureBox2"), "OnClick", EventArgs.Empty) ' the first layout
+        Return StampaPdf(Sub() CType(Casella(volantino, "Button10"), Button).PerformClick())
+    End Function
 
     ' Merce > Marketing && Statistiche: the suppliers' situation over a period, from the loads and
     ' unloads of their goods, valued at the goods' purchase and sale prices.
@@ -291,6 +321,11 @@ Public Class Marketing
         Threading.Thread.Sleep(500)
         Return pdf
     End Function
+
+    ' An event of the control raised (OnClick, OnCellDoubleClick ...), as the user's click raises it.
+    Private Shared Sub Evento(ByVal controllo As Control, ByVal nome As String, ByVal e As EventArgs)
+        controllo.GetType().GetMethod(nome, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(controllo, {e})
+    End Sub
 
     ' xdotool (X11 input, as a user gives it) run on the display of the tests, to its end.
     Private Shared Sub Xdotool(ByVal argomenti As String)

@@ -83,16 +83,14 @@ Partial Public Class NuovoVolantino
 
         '*************************************************************************
         'sezione aggiunta per creare le quote con le offerte
-        Dim objCommand As OleDb.OleDbCommand
+        Dim objCommand As Common.DbCommand
         Dim strquery As Object
         Dim descrizione As String
         strquery = "SELECT count(*) FROM OfferteVolantini WHERE Titolo Like ?"
-        objCommand = New OleDb.OleDbCommand(strquery, objConnection)
-        ' OleDb binds ? parameters by position, not by name, so the order of AddWithValue calls
-        ' must follow the order of the placeholders. Typing "sole" searches for "%sole%", a match
-        ' anywhere in the title.
-        objCommand.Parameters.AddWithValue("?", "%" & TextBox1.Text & "%")
-        Dim myReader1 As OleDb.OleDbDataReader = objCommand.ExecuteReader
+        objCommand = Comando(strquery, "%" & TextBox1.Text & "%")
+        ' The values of Comando are bound to the ? placeholders in their order. Typing "sole"
+        ' searches for "%sole%", a match anywhere in the title.
+        Dim myReader1 As Common.DbDataReader = objCommand.ExecuteReader
         Dim numeroitemrows As Integer
 
         Dim numeroitem As Integer
@@ -104,9 +102,8 @@ Partial Public Class NuovoVolantino
         If numeroitemrows > 0 Then
             strquery = "SELECT * FROM OfferteVolantini WHERE Titolo Like ?"
             Dim quantita As String
-            Dim objCommand2 As OleDb.OleDbCommand = New OleDb.OleDbCommand(strquery, objConnection)
-            objCommand2.Parameters.AddWithValue("?", "%" & TextBox1.Text & "%")
-            Dim myReader2 As OleDb.OleDbDataReader = objCommand2.ExecuteReader
+            Dim objCommand2 As Common.DbCommand = Comando(strquery, "%" & TextBox1.Text & "%")
+            Dim myReader2 As Common.DbDataReader = objCommand2.ExecuteReader
             ' The loop count comes from the first query and the result of Read is not checked, so
             ' both queries must see the same matching rows or the grid and the reader fall out of
             ' step.

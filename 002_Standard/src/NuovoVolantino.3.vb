@@ -50,20 +50,18 @@ Partial Public Class NuovoVolantino
         ' The row loop below runs exactly TotRecord times from this count, so both WHERE clauses
         ' must stay identical.
         qString = "SELECT count(*) FROM Merce WHERE Campo1 Like ?"
-        Dim objCommand As New OleDb.OleDbCommand(qString, objConnection)
+        Dim objCommand As Common.DbCommand = Comando(qString, "%" & TextBox1.Text & "%")
         ' OleDb binds "?" parameters by position, not by name. An empty search box gives "%%",
         ' which matches every non-null Campo1.
-        objCommand.Parameters.AddWithValue("?", "%" & TextBox1.Text & "%")
-        Dim objReader As OleDb.OleDbDataReader = objCommand.ExecuteReader()
+        Dim objReader As Common.DbDataReader = objCommand.ExecuteReader()
         objReader.Read()
         TotRecord = objReader(0)
         objReader.Close()
 
         If TotRecord > 0 Then
             qString = "SELECT ID,CodBar,Campo1 FROM Merce WHERE Campo1 Like ?"
-            Dim objCommand2 As New OleDb.OleDbCommand(qString, objConnection)
-            objCommand2.Parameters.AddWithValue("?", "%" & TextBox1.Text & "%")
-            Dim objReader2 As OleDb.OleDbDataReader = objCommand2.ExecuteReader
+            Dim objCommand2 As Common.DbCommand = Comando(qString, "%" & TextBox1.Text & "%")
+            Dim objReader2 As Common.DbDataReader = objCommand2.ExecuteReader
             For i As Integer = 0 To TotRecord - 1
                 ' The grid is cleared at the start, so row i is always the row just added.
                 DataGridView1.Rows.Add(1)
@@ -107,8 +105,8 @@ Partial Public Class NuovoVolantino
         Dim TotRecord As Integer
         Dim qString As Object = "SELECT count(*) FROM VolantiniTot"
 
-        Dim objCommand As New OleDb.OleDbCommand(qString, objConnection)
-        Dim objReader As OleDb.OleDbDataReader = objCommand.ExecuteReader()
+        Dim objCommand As Common.DbCommand = Comando(qString)
+        Dim objReader As Common.DbDataReader = objCommand.ExecuteReader()
         objReader.Read()
         TotRecord = objReader(0)
         objReader.Close()
@@ -117,8 +115,8 @@ Partial Public Class NuovoVolantino
             ' The count query and this one must cover the same rows, because the loop reads by
             ' that count.
             qString = "SELECT * FROM VolantiniTot"
-            Dim objCommand2 As New OleDb.OleDbCommand(qString, objConnection)
-            Dim objReader2 As OleDb.OleDbDataReader = objCommand2.ExecuteReader
+            Dim objCommand2 As Common.DbCommand = Comando(qString)
+            Dim objReader2 As Common.DbDataReader = objCommand2.ExecuteReader
             For i As Integer = 0 To TotRecord - 1
                 DataGridView6.Rows.Add(1)
                 objReader2.Read()
@@ -147,16 +145,16 @@ Partial Public Class NuovoVolantino
         Dim TotRecord As Integer
         Dim qString As Object = "SELECT count(*) FROM VolantiniTot"
 
-        Dim objCommand As New OleDb.OleDbCommand(qString, objConnection)
-        Dim objReader As OleDb.OleDbDataReader = objCommand.ExecuteReader()
+        Dim objCommand As Common.DbCommand = Comando(qString)
+        Dim objReader As Common.DbDataReader = objCommand.ExecuteReader()
         objReader.Read()
         TotRecord = objReader(0)
         objReader.Close()
 
         If TotRecord > 0 Then
             qString = "SELECT * FROM VolantiniTot"
-            Dim objCommand2 As New OleDb.OleDbCommand(qString, objConnection)
-            Dim objReader2 As OleDb.OleDbDataReader = objCommand2.ExecuteReader
+            Dim objCommand2 As Common.DbCommand = Comando(qString)
+            Dim objReader2 As Common.DbDataReader = objCommand2.ExecuteReader
             For i As Integer = 0 To TotRecord - 1
                 DataGridView8.Rows.Add(1)
                 objReader2.Read()
@@ -180,8 +178,8 @@ Partial Public Class NuovoVolantino
         Dim TotRecord As Integer
         Dim qString As Object = "SELECT count(*) FROM VolantiniTot"
 
-        Dim objCommand As New OleDb.OleDbCommand(qString, objConnection)
-        Dim objReader As OleDb.OleDbDataReader = objCommand.ExecuteReader()
+        Dim objCommand As Common.DbCommand = Comando(qString)
+        Dim objReader As Common.DbDataReader = objCommand.ExecuteReader()
         objReader.Read()
         TotRecord = objReader(0)
         objReader.Close()
@@ -200,8 +198,8 @@ Partial Public Class NuovoVolantino
 
             qString = "SELECT MAX(ID) FROM VolantiniTot"
 
-            Dim objCommand2 As New OleDb.OleDbCommand(qString, objConnection)
-            Dim objReader2 As OleDb.OleDbDataReader = objCommand2.ExecuteReader
+            Dim objCommand2 As Common.DbCommand = Comando(qString)
+            Dim objReader2 As Common.DbDataReader = objCommand2.ExecuteReader
             objReader2.Read()
             IDTemp = objReader2(0)
             objReader2.Close()
@@ -228,10 +226,9 @@ Partial Public Class NuovoVolantino
         If objConnection.State = ConnectionState.Closed Then objConnection.Open()
 
         Dim qString As Object = "SELECT ImgO FROM OfferteVolantini WHERE ID=?"
-        Dim objCommand2 As New OleDb.OleDbCommand(qString, objConnection)
+        Dim objCommand2 As Common.DbCommand = Comando(qString, CInt(DataGridView1.Item(0, DataGridView1.CurrentRow.Index).Value))
         ' The Merce ID from column 0 of DataGridView1 is used as the OfferteVolantini key.
-        objCommand2.Parameters.AddWithValue("?", CInt(DataGridView1.Item(0, DataGridView1.CurrentRow.Index).Value))
-        Dim objReader2 As OleDb.OleDbDataReader = objCommand2.ExecuteReader
+        Dim objReader2 As Common.DbDataReader = objCommand2.ExecuteReader
         objReader2.Read()
 
         Try
@@ -262,9 +259,8 @@ Partial Public Class NuovoVolantino
                 ' SELECT * makes every reader index depend on the column order of
                 ' OfferteVolantini; adding or reordering table columns shifts the whole mapping.
                 Dim qString As Object = "SELECT * FROM OfferteVolantini WHERE ID=?"
-                Dim objCommand2 As New OleDb.OleDbCommand(qString, objConnection)
-                objCommand2.Parameters.AddWithValue("?", CInt(DataGridView1.Item(0, DataGridView1.CurrentRow.Index).Value))
-                Dim objReader2 As OleDb.OleDbDataReader = objCommand2.ExecuteReader
+                Dim objCommand2 As Common.DbCommand = Comando(qString, CInt(DataGridView1.Item(0, DataGridView1.CurrentRow.Index).Value))
+                Dim objReader2 As Common.DbDataReader = objCommand2.ExecuteReader
                 objReader2.Read()
                 DataGridView2.Rows.Add(1)
                 ' Reader column 2 goes into both grid columns 3 and 4. Grid columns 11 to 16 take
@@ -315,9 +311,8 @@ Partial Public Class NuovoVolantino
             ' still closed below.
             Try
                 Dim qString As Object = "SELECT * FROM OfferteVolantini WHERE ID=?"
-                Dim objCommand2 As New OleDb.OleDbCommand(qString, objConnection)
-                objCommand2.Parameters.AddWithValue("?", CInt(DataGridView1.Item(0, DataGridView1.CurrentRow.Index).Value))
-                Dim objReader2 As OleDb.OleDbDataReader = objCommand2.ExecuteReader
+                Dim objCommand2 As Common.DbCommand = Comando(qString, CInt(DataGridView1.Item(0, DataGridView1.CurrentRow.Index).Value))
+                Dim objReader2 As Common.DbDataReader = objCommand2.ExecuteReader
                 objReader2.Read()
                 DataGridView5.Rows.Add(1)
                 DataGridView5.Item(0, DataGridView5.Rows.Count - 1).Value = objReader2(0)
@@ -560,12 +555,10 @@ Partial Public Class NuovoVolantino
         DataGridView7.Rows.Clear()
         If DataGridView8.CurrentRow Is Nothing Then Exit Sub
         If objConnection.State = ConnectionState.Closed Then objConnection.Open()
-        Dim Cmd As New OleDbCommand("SELECT Validità FROM VolantiniTot WHERE ID=?", objConnection)
-        Cmd.Parameters.AddWithValue("@ID", CInt(DataGridView8.Item(0, DataGridView8.CurrentRow.Index).Value))
+        Dim Cmd As Common.DbCommand = Comando("SELECT Validità FROM VolantiniTot WHERE ID=?", CInt(DataGridView8.Item(0, DataGridView8.CurrentRow.Index).Value))
         DateTimePicker9.Value = Cmd.ExecuteScalar()
-        Cmd = New OleDbCommand("SELECT * FROM ContenutoVolantini WHERE Protocollo=? ORDER BY ID", objConnection)
-        Cmd.Parameters.AddWithValue("@Protocollo", DataGridView8.Item(2, DataGridView8.CurrentRow.Index).Value.ToString)
-        Dim Reader As OleDbDataReader = Cmd.ExecuteReader
+        Cmd = Comando("SELECT * FROM ContenutoVolantini WHERE Protocollo=? ORDER BY ID", DataGridView8.Item(2, DataGridView8.CurrentRow.Index).Value.ToString)
+        Dim Reader As Common.DbDataReader = Cmd.ExecuteReader
         ' Table column of each grid column, as RiempiCampi reads them; column 1 is the position.
         Dim Colonne() As Integer = {0, 0, 1, 2, 2, 3, 4, 5, 6, 7, 8, 14, 13, 12, 11, 10, 9, 20, 19, 18, 17, 16, 15, 21}
         While Reader.Read()

@@ -16,7 +16,7 @@ Partial Public Class NuovoVolantino
 
     Private Sub SalvaVolantino()
 
-        Dim myCommand, myCmnd As OleDb.OleDbCommand
+        Dim myCommand, myCmnd As Common.DbCommand
         Dim myDataAdapter As OleDb.OleDbDataAdapter
         ' A #...# date literal in the SQL is read month first, so this string is built as
         ' month/day/year. Day 3 of month 4 becomes "4/3/" followed by the year.
@@ -35,10 +35,9 @@ Partial Public Class NuovoVolantino
 ' Tries one protocol per pass and stops at the first one with no VolantiniTot row. If 105 and 106
 ' are taken, the flyer is saved as 107.
 FNDNP:  myStr = "SELECT count(*) FROM VolantiniTot WHERE Protocollo=?"
-        myCmnd = (New OleDb.OleDbCommand(myStr, objConnection))
-        myCmnd.Parameters.AddWithValue("@Protocollo", Prtc)
+        myCmnd = Comando(myStr, Prtc)
 
-        Dim dr As OleDb.OleDbDataReader = myCmnd.ExecuteReader
+        Dim dr As Common.DbDataReader = myCmnd.ExecuteReader
         dr.Read()
         ret = CInt(dr.Item(0))
         dr.Close()
@@ -51,13 +50,17 @@ FNDNP:  myStr = "SELECT count(*) FROM VolantiniTot WHERE Protocollo=?"
         End If
 
         myStr = "INSERT INTO VolantiniTot (Protocollo,nome,codice,Titolo,Data1,Validità,noteO)"
-        myStr += " VALUES "
-        ' Single quotes are doubled so text containing an apostrophe stays inside its SQL string
-        ' literal.
-        myStr += "('" & Prtc.Replace("'", "''") & "','" & TextBox3.Text.Replace("'", "''") & "','" & TextBox4.Text.Replace("'", "''") & "','" & TextBox14.Text.Replace("'", "''") & "',"
-        myStr += "#" & Dateval1 & "#,#" & DateVal2 & "#,'" & TextBox5.Text.Replace("'", "''") & "')"
-
-        myCommand = New OleDb.OleDbCommand(myStr, objConnection)
+        If TypeOf objConnection Is OleDb.OleDbConnection Then
+            myStr += " VALUES "
+            ' Single quotes are doubled so text containing an apostrophe stays inside its SQL string
+            ' literal.
+            myStr += "('" & Prtc.Replace("'", "''") & "','" & TextBox3.Text.Replace("'", "''") & "','" & TextBox4.Text.Replace("'", "''") & "','" & TextBox14.Text.Replace("'", "''") & "',"
+            myStr += "#" & Dateval1 & "#,#" & DateVal2 & "#,'" & TextBox5.Text.Replace("'", "''") & "')"
+            myCommand = NuovoComando(objConnection, myStr)
+        Else
+            ' The MySQL server reads no #date# literal nor a price written "2,5": the values go as parameters.
+            myCommand = Comando(myStr & " VALUES (?,?,?,?,?,?,?)", Prtc, TextBox3.Text, TextBox4.Text, TextBox14.Text, DateTimePicker1.Value.Date, DateTimePicker2.Value.Date, TextBox5.Text)
+        End If
         myDataAdapter = CType(myCommand.ExecuteScalar(), OleDb.OleDbDataAdapter)
 
         ' Each grid row becomes one ContenutoVolantini row under the same protocol as the header
@@ -116,7 +119,16 @@ FNDNP:  myStr = "SELECT count(*) FROM VolantiniTot WHERE Protocollo=?"
 
             SqlCont += "'" & Immagine1 & "','" & Immagine2 & "','" & Prtc.Replace("'", "''") & "')"
 
-            myCmnd = New OleDb.OleDbCommand(SqlCont, objConnection)
+            If TypeOf objConnection Is OleDb.OleDbConnection Then
+                myCmnd = NuovoComando(objConnection, SqlCont)
+            Else
+                Dim Valori As New List(Of Object)
+                For Each c As Integer In {2, 4, 5, 6, 7, 8, 9, 10, 16, 15, 14, 13, 12, 11, 22, 21, 20, 19, 18, 17, 23, 24}
+                    Valori.Add(If(c = 10 OrElse c = 11 OrElse c = 17, CObj(CDbl(DataGridView2.Item(c, i).Value)), DataGridView2.Item(c, i).Value.ToString))
+                Next
+                Valori.Add(Prtc)
+                myCmnd = Comando(SqlCont.Remove(SqlCont.IndexOf(" VALUES ")) & " VALUES (" & String.Join(",", Enumerable.Repeat("?", Valori.Count)) & ")", Valori.ToArray())
+            End If
             myDataAdapter = CType(myCmnd.ExecuteScalar(), OleDb.OleDbDataAdapter)
 
         Next
@@ -218,8 +230,8 @@ FNDNP:  myStr = "SELECT count(*) FROM VolantiniTot WHERE Protocollo=?"
         Dim pref5 As Font = New Font("Arial", 16, FontStyle.Bold)
         Dim pref6 As Font = New Font("Arial", 7, FontStyle.Bold)
         Dim pref7 As Font = New Font("Arial", 24, FontStyle.Bold)
-        Dim myCommand As OleDb.OleDbCommand
-        Dim myDataReader As OleDb.OleDbDataReader
+        Dim myCommand As Common.DbCommand
+        Dim myDataReader As Common.DbDataReader
         Dim RigaCorrente As Integer
 
         Dim str As String
@@ -240,7 +252,7 @@ FNDNP:  myStr = "SELECT count(*) FROM VolantiniTot WHERE Protocollo=?"
         ' 1 the shop name.
         If objConnection.State = ConnectionState.Closed Then objConnection.Open()
         str = "Select * FROM DatiFatture"
-        myCommand = (New OleDb.OleDbCommand(str, objConnection))
+        myCommand = Comando(str)
         myDataReader = myCommand.ExecuteReader
 
         myDataReader.Read()

@@ -16,7 +16,7 @@ Partial Public Class NuovoVolantino
 
     Private Sub PrintDocument2_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument2.PrintPage
         Dim P As Integer = 0
-        Dim myCommand As OleDbCommand
+        Dim myCommand As Common.DbCommand
         Dim myField As Integer
 
         Dim fontstruzione0 As New Font("Arial", 5, FontStyle.Bold)
@@ -48,8 +48,8 @@ Partial Public Class NuovoVolantino
 
         SelecStringa = "Select * FROM DatiFatture"
 
-        myCommand = New OleDbCommand(SelecStringa, objConnection)
-        Dim myReader As OleDbDataReader = myCommand.ExecuteReader
+        myCommand = Comando(SelecStringa)
+        Dim myReader As Common.DbDataReader = myCommand.ExecuteReader
         myReader.Read()
 
 
@@ -265,7 +265,7 @@ Partial Public Class NuovoVolantino
 
     Private Sub PrintDocument3_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument3.PrintPage
         Dim P As Integer = 0
-        Dim myCommand As OleDbCommand
+        Dim myCommand As Common.DbCommand
         Dim myField As Integer
 
         Dim fontstruzione0 As New Font("Arial", 8)
@@ -296,8 +296,8 @@ Partial Public Class NuovoVolantino
 
         SelecStringa = "Select * FROM DatiFatture"
 
-        myCommand = New OleDbCommand(SelecStringa, objConnection)
-        Dim myReader As OleDbDataReader = myCommand.ExecuteReader
+        myCommand = Comando(SelecStringa)
+        Dim myReader As Common.DbDataReader = myCommand.ExecuteReader
         myReader.Read()
 
 
@@ -607,12 +607,12 @@ Partial Public Class NuovoVolantino
         End If
 
         Dim SelecString As String
-        Dim Cmd As OleDbCommand
-        Dim Reader As OleDbDataReader
+        Dim Cmd As Common.DbCommand
+        Dim Reader As Common.DbDataReader
         ' The header comes from the VolantiniTot row whose ID is in column 0 of the selected row.
         SelecString = "SELECT * FROM VolantiniTot WHERE ID=" & Me.DataGridView6.Item(0, Me.DataGridView6.CurrentRow.Index).Value
 
-        Cmd = New OleDbCommand(SelecString, objConnection)
+        Cmd = Comando(SelecString)
         Reader = Cmd.ExecuteReader
         Reader.Read()
 
@@ -630,15 +630,14 @@ Partial Public Class NuovoVolantino
         Reader.Close()
 
         Dim SelecString2 As String
-        Dim Cmd2 As OleDbCommand
-        Dim Reader2 As OleDbDataReader
+        Dim Cmd2 As Common.DbCommand
+        Dim Reader2 As Common.DbDataReader
 
         Dim TotaleRighe As Integer
         ' Counted first because the loop below reads exactly this many rows. Items are matched on
         ' the protocol in TextBox83, which is filled just above from column 1 of the header.
         SelecString2 = "SELECT count(*) FROM ContenutoVolantini WHERE Protocollo=?"
-        Cmd2 = New OleDbCommand(SelecString2, objConnection)
-        Cmd2.Parameters.AddWithValue("@Protocollo", Me.TextBox83.Text)
+        Cmd2 = Comando(SelecString2, Me.TextBox83.Text)
         Reader2 = Cmd2.ExecuteReader
         Reader2.Read()
         TotaleRighe = CInt(Reader2(0))
@@ -653,8 +652,7 @@ Partial Public Class NuovoVolantino
 
             SelecString = "SELECT * FROM ContenutoVolantini WHERE Protocollo=?"
 
-            Cmd = New OleDbCommand(SelecString, objConnection)
-            Cmd.Parameters.AddWithValue("@Protocollo", Me.TextBox83.Text)
+            Cmd = Comando(SelecString, Me.TextBox83.Text)
             Reader = Cmd.ExecuteReader
 
 

@@ -22,11 +22,11 @@ Partial Public Class NuovoVolantino
         End If
         'CONTO QUANTI RECORD
         Dim StrSQL As Object
-        Dim objCommand As OleDbCommand
-        Dim objReader As OleDbDataReader
+        Dim objCommand As Common.DbCommand
+        Dim objReader As Common.DbDataReader
         Dim Ntotale As Integer
         StrSQL = "SELECT count(*) FROM Anagrafica"
-        objCommand = New OleDbCommand(StrSQL, objConnection)
+        objCommand = Comando(StrSQL)
         objReader = objCommand.ExecuteReader
         objReader.Read()
         ' The read loop below takes its iteration count from this total, so it reads exactly
@@ -38,9 +38,9 @@ Partial Public Class NuovoVolantino
         'SCORRO I RECORD PER RACCOGLIERE LE MAIL
         If Ntotale > 0 Then
             StrSQL = "SELECT ID,mail1,mail2 FROM Anagrafica ORDER BY ID"
-            Dim objCommandMAIL As OleDbCommand
-            Dim objReaderMAIL As OleDbDataReader
-            objCommandMAIL = New OleDbCommand(StrSQL, objConnection)
+            Dim objCommandMAIL As Common.DbCommand
+            Dim objReaderMAIL As Common.DbDataReader
+            objCommandMAIL = Comando(StrSQL)
             objReaderMAIL = objCommandMAIL.ExecuteReader
             Dim j As Integer = 0
             For j = 0 To Ntotale - 1
@@ -217,8 +217,8 @@ Partial Public Class NuovoVolantino
         ' The header comes from the first row of DatiFatture. Column 1 is the shop name and column
         ' 10 is the logo path. The query runs again on every page.
         sqlstring = "Select * FROM DatiFatture"
-        Dim comando As New OleDb.OleDbCommand(sqlstring, objConnection)
-        Dim reader As OleDbDataReader = comando.ExecuteReader()
+        Dim comando As Common.DbCommand = Me.Comando(sqlstring)
+        Dim reader As Common.DbDataReader = comando.ExecuteReader()
         reader.Read()
 
         logoazienda = ""

@@ -9,12 +9,9 @@ Partial Public Class NuovoVolantino
 
     ''' <summary>
     ''' The path is read once, when this form is constructed, so Principale.TextBox5 must already
-    ''' hold it; later changes to it are not seen.
+    ''' hold it; later changes to it are not seen. zNuovoVolantino keeps the flyers on the MySQL server.
     ''' </summary>
-    Dim objConnection As OleDbConnection = New OleDbConnection( _
-    "Provider=Microsoft.Jet.OLEDB.4.0;" & _
-    "Data Source=" & Principale.TextBox5.Text & ";" & _
-    "Persist Security Info=False")
+    Dim objConnection As Common.DbConnection = Connessione()
     Dim NumPagParziale As Integer = 1
     Dim STARTC As Integer = 0
     Dim ENDC As Integer = 0
@@ -24,6 +21,19 @@ Partial Public Class NuovoVolantino
     Public Sub New()
         InitializeComponent()
     End Sub
+
+    Protected Overridable Function Connessione() As Common.DbConnection
+        Return ConnessioneAccess()
+    End Function
+
+    ' A command on the form's connection, its values bound in order to the ? of sql.
+    Private Function Comando(ByVal sql As String, ByVal ParamArray valori() As Object) As Common.DbCommand
+        Dim parti() As String = sql.Split("?"c)
+        For i As Integer = 1 To parti.Length - 1
+            parti(i) = "@p" & (i - 1) & parti(i)
+        Next
+        Return NuovoComando(objConnection, String.Concat(parti), valori)
+    End Function
 
     'Form esegue l'override del metodo Dispose per pulire l'elenco dei componenti.
     <System.Diagnostics.DebuggerNonUserCode()> _

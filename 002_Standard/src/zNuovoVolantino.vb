@@ -1,8 +1,12 @@
 ''' <summary>
-''' Gestione Volantini in modalità iNet. Le tabelle dei volantini (VolantiniTot,
-''' ContenutoVolantini) esistono solo nel database locale, dove Principale le crea, quindi la
-''' schermata è quella di NuovoVolantino, sugli stessi dati.
+''' Gestione Volantini in modalità iNet: NuovoVolantino on the MySQL server, where the offers
+''' (OfferteVolantini) and the flyers (VolantiniTot, ContenutoVolantini) are kept.
 ''' </summary>
 Public Class zNuovoVolantino
     Inherits NuovoVolantino
+
+    Protected Overrides Function Connessione() As Common.DbConnection
+        Return ConnessioneMySql()
+    End Function
+
 End Class

@@ -900,6 +900,47 @@ CREATE TABLE IF NOT EXISTS `OfferteVolantini` (
   `noteO`         LONGTEXT
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
 
+-- The flyers of Gestione Volantini (zNuovoVolantino), as Principale's TabVolantiniTot and
+-- TabContenutoVolantini create them in Database.mdb.
+
+CREATE TABLE IF NOT EXISTS `VolantiniTot` (
+  `ID`          INT NOT NULL AUTO_INCREMENT PRIMARY KEY,
+  `Protocollo`  VARCHAR(255),
+  `nome`        VARCHAR(255),
+  `codice`      VARCHAR(255),
+  `Titolo`      VARCHAR(255),
+  `Data1`       DATE,
+  `Validità`    DATE,
+  `noteO`       LONGTEXT
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
+CREATE TABLE IF NOT EXISTS `ContenutoVolantini` (
+  `ID`            INT NOT NULL AUTO_INCREMENT PRIMARY KEY,
+  `CodiceOfferta` VARCHAR(255),
+  `Titolo`        VARCHAR(255),
+  `Titolo1`       VARCHAR(255),
+  `Codice1`       VARCHAR(255),
+  `riga11`        VARCHAR(255),
+  `riga12`        VARCHAR(255),
+  `riga13`        VARCHAR(255),
+  `prezz1`        double,
+  `Titolo2`       VARCHAR(255),
+  `Codice2`       VARCHAR(255),
+  `riga21`        VARCHAR(255),
+  `riga22`        VARCHAR(255),
+  `riga23`        VARCHAR(255),
+  `prezz2`        double,
+  `Titolo3`       VARCHAR(255),
+  `Codice3`       VARCHAR(255),
+  `riga31`        VARCHAR(255),
+  `riga32`        VARCHAR(255),
+  `riga33`        VARCHAR(255),
+  `prezz3`        double,
+  `img`           LONGTEXT,
+  `noteO`         LONGTEXT,
+  `Protocollo`    VARCHAR(255)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
+
 -- iTabFtPa (e-invoices).
 
 CREATE TABLE IF NOT EXISTS `DocFtPA` (
