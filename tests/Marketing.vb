@@ -274,6 +274,72 @@ Public Class Marketing
         Assert.AreEqual("SCARICARE LA TESSERA F002 dei punti GOLD riferiti a PRODOTTI?", messaggi(0))
     End Sub
 
+    ' Gestione Tessere: the first card picked, 30 SILVER points added to its services (AUMENTA),
+    ' the quantity typed in the InputBox; the box shows the new total.
+    <Test>
+    Public Sub GestioneTessereAumentaIPunti()
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Try
+            Sqlite("Database.mdb", "INSERT INTO Anagrafica (ID,RagioneSociale,Cognome,Nome) VALUES (1,'','Rossi','Mario'),(2,'','Bianchi','Anna');" &
+                   "INSERT INTO TessereFidelity (Codice,IDCliente,DataIN,PuntiA1,PuntiA5) VALUES ('F001','1','2024-01-15',120,10),('F002','2','2024-02-01',80,5)")
+            Assert.AreEqual("40", PuntiTessera(principale, "TessereFidelity", "SERVIZI", "SILVER", "AUMENTA", "30", "TextBox6"))
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual("F001|120|40" & vbLf & "F002|80|5", Sqlite("Database.mdb", "SELECT Codice,PuntiA1,PuntiA5 FROM TessereFidelity ORDER BY Codice"), String.Join(" / ", messaggi))
+        Assert.AreEqual("AUMENTA n°30 punti SILVER riferiti a SERVIZI?", messaggi(0))
+    End Sub
+
+    ' The same form on MariaDB (zTessereFidelity): 20 GOLD product points taken off (SCALA).
+    <Test>
+    Public Sub GestioneTessereScalaIPuntiSuMySql()
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Try
+            PassaAMySql(principale)
+            messaggi.Clear()
+            MySqlEsegui("INSERT INTO Anagrafica (ID,RagioneSociale,Cognome,Nome) VALUES (1,'','Rossi','Mario'),(2,'','Bianchi','Anna');" &
+                        "INSERT INTO TessereFidelity (Codice,IDCliente,DataIN,PuntiA1,PuntiA5) VALUES ('F001','1','2024-01-15',120,10),('F002','2','2024-02-01',80,5)")
+            Assert.AreEqual("100", PuntiTessera(principale, "zTessereFidelity", "PRODOTTI", "GOLD", "SCALA", "20", "TextBox2"))
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual("F001|100|10;F002|80|5", MySqlLeggi("SELECT GROUP_CONCAT(CONCAT_WS('|',Codice,PuntiA1,PuntiA5) ORDER BY Codice SEPARATOR ';') FROM TessereFidelity"), String.Join(" / ", messaggi))
+        Assert.AreEqual("SCALA n°20 punti GOLD riferiti a PRODOTTI?", messaggi(0))
+    End Sub
+
+    ' Gestione Tessere opened from its menu item (nome: the form the mode opens), the first card
+    ' picked and the operation run on the points chosen, the quantity typed in the InputBox; the
+    ' box that shows those points afterwards.
+    Private Shared Function PuntiTessera(ByVal principale As Form, ByVal nome As String, ByVal riferimento As String, ByVal tipologia As String, ByVal operazione As String, ByVal punti As String, ByVal risultato As String) As String
+        Premi(principale, "GestioneCardToolStripMenuItem")
+        Dim tessere As Form = Modulo(nome)
+        Assert.AreEqual("2", Casella(tessere, "Label22").Text)
+        CType(Casella(tessere, "ComboBox4"), ComboBox).SelectedIndex = 0
+        Assert.AreEqual("Tessera di Rossi Mario", Casella(tessere, "GroupBox1").Text)
+        CType(Casella(tessere, "ComboBox1"), ComboBox).SelectedItem = riferimento
+        CType(Casella(tessere, "ComboBox2"), ComboBox).SelectedItem = tipologia
+        CType(Casella(tessere, "ComboBox3"), ComboBox).SelectedItem = operazione
+        ' Mono's InputBox is a plain form titled as the code titles it, with one box and OK.
+        Dim timer As New Timer With {.Interval = 100}
+        AddHandler timer.Tick, Sub()
+                                   For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                                       If f.GetType() Is GetType(Form) AndAlso f.Visible AndAlso f.Text = "OPERAZIONE" Then
+                                           f.Controls.OfType(Of TextBox).Single().Text = punti
+                                           f.DialogResult = DialogResult.OK
+                                       End If
+                                   Next
+                               End Sub
+        timer.Start()
+        Try
+            CType(Casella(tessere, "Button1"), Button).PerformClick()
+        Finally
+            timer.Stop()
+        End Try
+        Return Casella(tessere, risultato).Text
+    End Function
+
     ' Regali > Promozione Bonus shows the card number the rewards programme gives this machine: the
     ' digits of its volume serial.
     <Test>

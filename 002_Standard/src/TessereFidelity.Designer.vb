@@ -103,715 +103,722 @@ Partial Class TessereFidelity
         '
         'Label16
         '
+        Me.Label16.Location = New System.Drawing.Point(12, 15)
+        Me.Label16.Text = "Codice tessera:"
         Me.Label16.AutoSize = True
-        Me.Label16.Location = New System.Drawing.Point(12, 12)
         Me.Label16.Name = "Label16"
         Me.Label16.TabIndex = 0
-        Me.Label16.Text = "Label16"
         '
         'Label17
         '
+        Me.Label17.Location = New System.Drawing.Point(235, 15)
+        Me.Label17.Text = "Tessera:"
         Me.Label17.AutoSize = True
-        Me.Label17.Location = New System.Drawing.Point(162, 12)
         Me.Label17.Name = "Label17"
         Me.Label17.TabIndex = 1
-        Me.Label17.Text = "Label17"
         '
         'Label18
         '
+        Me.Label18.Location = New System.Drawing.Point(425, 15)
+        Me.Label18.Text = "Titolare:"
         Me.Label18.AutoSize = True
-        Me.Label18.Location = New System.Drawing.Point(312, 12)
         Me.Label18.Name = "Label18"
         Me.Label18.TabIndex = 2
-        Me.Label18.Text = "Label18"
         '
         'Label19
         '
+        Me.Label19.Location = New System.Drawing.Point(12, 45)
+        Me.Label19.Text = "Tessere registrate:"
         Me.Label19.AutoSize = True
-        Me.Label19.Location = New System.Drawing.Point(462, 12)
         Me.Label19.Name = "Label19"
         Me.Label19.TabIndex = 3
-        Me.Label19.Text = "Label19"
         '
         'Label20
         '
+        Me.Label20.Location = New System.Drawing.Point(10, 175)
+        Me.Label20.Text = "Regola dei punti (clic sulla voce):"
         Me.Label20.AutoSize = True
-        Me.Label20.Location = New System.Drawing.Point(612, 12)
         Me.Label20.Name = "Label20"
         Me.Label20.TabIndex = 4
-        Me.Label20.Text = "Label20"
         '
         'Label21
         '
+        Me.Label21.Location = New System.Drawing.Point(12, 373)
+        Me.Label21.Text = "Riferimento:"
         Me.Label21.AutoSize = True
-        Me.Label21.Location = New System.Drawing.Point(762, 12)
         Me.Label21.Name = "Label21"
         Me.Label21.TabIndex = 5
-        Me.Label21.Text = "Label21"
         '
         'Label22
         '
+        Me.Label22.Location = New System.Drawing.Point(115, 45)
+        Me.Label22.Text = "0"
         Me.Label22.AutoSize = True
-        Me.Label22.Location = New System.Drawing.Point(12, 37)
         Me.Label22.Name = "Label22"
         Me.Label22.TabIndex = 6
-        Me.Label22.Text = "Label22"
         '
         'Label23
         '
+        Me.Label23.Location = New System.Drawing.Point(10, 20)
+        Me.Label23.Text = ""
         Me.Label23.AutoSize = True
-        Me.Label23.Location = New System.Drawing.Point(162, 37)
         Me.Label23.Name = "Label23"
         Me.Label23.TabIndex = 7
-        Me.Label23.Text = "Label23"
         '
         'Label24
         '
+        Me.Label24.Location = New System.Drawing.Point(210, 373)
+        Me.Label24.Text = "Tipologia:"
         Me.Label24.AutoSize = True
-        Me.Label24.Location = New System.Drawing.Point(312, 37)
         Me.Label24.Name = "Label24"
         Me.Label24.TabIndex = 8
-        Me.Label24.Text = "Label24"
         '
         'Label25
         '
+        Me.Label25.Location = New System.Drawing.Point(385, 373)
+        Me.Label25.Text = "Operazione:"
         Me.Label25.AutoSize = True
-        Me.Label25.Location = New System.Drawing.Point(462, 37)
         Me.Label25.Name = "Label25"
         Me.Label25.TabIndex = 9
-        Me.Label25.Text = "Label25"
         '
         'TextBox1
         '
-        Me.TextBox1.Location = New System.Drawing.Point(612, 37)
+        Me.TextBox1.Location = New System.Drawing.Point(100, 12)
+        Me.TextBox1.Size = New System.Drawing.Size(120, 20)
         Me.TextBox1.Name = "TextBox1"
-        Me.TextBox1.Size = New System.Drawing.Size(140, 20)
         Me.TextBox1.TabIndex = 10
         '
         'TextBox2
         '
-        Me.TextBox2.Location = New System.Drawing.Point(762, 37)
+        Me.TextBox2.Location = New System.Drawing.Point(130, 46)
+        Me.TextBox2.Size = New System.Drawing.Size(50, 20)
         Me.TextBox2.Name = "TextBox2"
-        Me.TextBox2.Size = New System.Drawing.Size(140, 20)
         Me.TextBox2.TabIndex = 11
         '
         'TextBox3
         '
-        Me.TextBox3.Location = New System.Drawing.Point(12, 65)
+        Me.TextBox3.Location = New System.Drawing.Point(130, 76)
+        Me.TextBox3.Size = New System.Drawing.Size(50, 20)
         Me.TextBox3.Name = "TextBox3"
-        Me.TextBox3.Size = New System.Drawing.Size(140, 20)
         Me.TextBox3.TabIndex = 12
         '
         'TextBox4
         '
-        Me.TextBox4.Location = New System.Drawing.Point(162, 65)
+        Me.TextBox4.Location = New System.Drawing.Point(130, 106)
+        Me.TextBox4.Size = New System.Drawing.Size(50, 20)
         Me.TextBox4.Name = "TextBox4"
-        Me.TextBox4.Size = New System.Drawing.Size(140, 20)
         Me.TextBox4.TabIndex = 13
         '
         'TextBox5
         '
-        Me.TextBox5.Location = New System.Drawing.Point(312, 65)
+        Me.TextBox5.Location = New System.Drawing.Point(310, 46)
+        Me.TextBox5.Size = New System.Drawing.Size(50, 20)
         Me.TextBox5.Name = "TextBox5"
-        Me.TextBox5.Size = New System.Drawing.Size(140, 20)
         Me.TextBox5.TabIndex = 14
         '
         'TextBox6
         '
-        Me.TextBox6.Location = New System.Drawing.Point(462, 65)
+        Me.TextBox6.Location = New System.Drawing.Point(310, 76)
+        Me.TextBox6.Size = New System.Drawing.Size(50, 20)
         Me.TextBox6.Name = "TextBox6"
-        Me.TextBox6.Size = New System.Drawing.Size(140, 20)
         Me.TextBox6.TabIndex = 15
         '
         'TextBox7
         '
-        Me.TextBox7.Location = New System.Drawing.Point(612, 65)
+        Me.TextBox7.Location = New System.Drawing.Point(310, 106)
+        Me.TextBox7.Size = New System.Drawing.Size(50, 20)
         Me.TextBox7.Name = "TextBox7"
-        Me.TextBox7.Size = New System.Drawing.Size(140, 20)
         Me.TextBox7.TabIndex = 16
         '
         'TextBox8
         '
-        Me.TextBox8.Location = New System.Drawing.Point(762, 65)
+        Me.TextBox8.Location = New System.Drawing.Point(490, 46)
+        Me.TextBox8.Size = New System.Drawing.Size(50, 20)
         Me.TextBox8.Name = "TextBox8"
-        Me.TextBox8.Size = New System.Drawing.Size(140, 20)
         Me.TextBox8.TabIndex = 17
         '
         'TextBox10
         '
-        Me.TextBox10.Location = New System.Drawing.Point(12, 93)
+        Me.TextBox10.Location = New System.Drawing.Point(490, 76)
+        Me.TextBox10.Size = New System.Drawing.Size(50, 20)
         Me.TextBox10.Name = "TextBox10"
-        Me.TextBox10.Size = New System.Drawing.Size(140, 20)
         Me.TextBox10.TabIndex = 18
         '
         'TextBox11
         '
-        Me.TextBox11.Location = New System.Drawing.Point(162, 93)
+        Me.TextBox11.Location = New System.Drawing.Point(490, 106)
+        Me.TextBox11.Size = New System.Drawing.Size(50, 20)
         Me.TextBox11.Name = "TextBox11"
-        Me.TextBox11.Size = New System.Drawing.Size(140, 20)
         Me.TextBox11.TabIndex = 19
         '
         'TextBox12
         '
-        Me.TextBox12.Location = New System.Drawing.Point(312, 93)
+        Me.TextBox12.Location = New System.Drawing.Point(130, 141)
+        Me.TextBox12.Size = New System.Drawing.Size(50, 20)
         Me.TextBox12.Name = "TextBox12"
-        Me.TextBox12.Size = New System.Drawing.Size(140, 20)
         Me.TextBox12.TabIndex = 20
         '
         'TextBox13
         '
-        Me.TextBox13.Location = New System.Drawing.Point(462, 93)
+        Me.TextBox13.Location = New System.Drawing.Point(10, 192)
+        Me.TextBox13.Size = New System.Drawing.Size(718, 88)
+        Me.TextBox13.Multiline = True
+        Me.TextBox13.ReadOnly = True
         Me.TextBox13.Name = "TextBox13"
-        Me.TextBox13.Size = New System.Drawing.Size(140, 20)
         Me.TextBox13.TabIndex = 21
         '
         'TextBox14
         '
-        Me.TextBox14.Location = New System.Drawing.Point(612, 93)
+        Me.TextBox14.Location = New System.Drawing.Point(670, 46)
+        Me.TextBox14.Size = New System.Drawing.Size(50, 20)
+        Me.TextBox14.ReadOnly = True
         Me.TextBox14.Name = "TextBox14"
-        Me.TextBox14.Size = New System.Drawing.Size(140, 20)
         Me.TextBox14.TabIndex = 22
         '
         'TextBox15
         '
-        Me.TextBox15.Location = New System.Drawing.Point(762, 93)
+        Me.TextBox15.Location = New System.Drawing.Point(670, 76)
+        Me.TextBox15.Size = New System.Drawing.Size(50, 20)
+        Me.TextBox15.ReadOnly = True
         Me.TextBox15.Name = "TextBox15"
-        Me.TextBox15.Size = New System.Drawing.Size(140, 20)
         Me.TextBox15.TabIndex = 23
         '
         'TextBox16
         '
-        Me.TextBox16.Location = New System.Drawing.Point(12, 121)
+        Me.TextBox16.Location = New System.Drawing.Point(670, 106)
+        Me.TextBox16.Size = New System.Drawing.Size(50, 20)
+        Me.TextBox16.ReadOnly = True
         Me.TextBox16.Name = "TextBox16"
-        Me.TextBox16.Size = New System.Drawing.Size(140, 20)
         Me.TextBox16.TabIndex = 24
         '
         'ComboBox1
         '
-        Me.ComboBox1.Location = New System.Drawing.Point(162, 121)
+        Me.ComboBox1.Location = New System.Drawing.Point(85, 370)
+        Me.ComboBox1.Size = New System.Drawing.Size(110, 21)
         Me.ComboBox1.Name = "ComboBox1"
-        Me.ComboBox1.Size = New System.Drawing.Size(140, 21)
         Me.ComboBox1.TabIndex = 25
         '
         'ComboBox2
         '
-        Me.ComboBox2.Location = New System.Drawing.Point(312, 121)
+        Me.ComboBox2.Location = New System.Drawing.Point(270, 370)
+        Me.ComboBox2.Size = New System.Drawing.Size(100, 21)
         Me.ComboBox2.Name = "ComboBox2"
-        Me.ComboBox2.Size = New System.Drawing.Size(140, 21)
         Me.ComboBox2.TabIndex = 26
         '
         'ComboBox3
         '
-        Me.ComboBox3.Location = New System.Drawing.Point(462, 121)
+        Me.ComboBox3.Location = New System.Drawing.Point(455, 370)
+        Me.ComboBox3.Size = New System.Drawing.Size(110, 21)
         Me.ComboBox3.Name = "ComboBox3"
-        Me.ComboBox3.Size = New System.Drawing.Size(140, 21)
         Me.ComboBox3.TabIndex = 27
         '
         'ComboBox4
         '
-        Me.ComboBox4.Location = New System.Drawing.Point(612, 121)
+        Me.ComboBox4.Location = New System.Drawing.Point(290, 12)
+        Me.ComboBox4.Size = New System.Drawing.Size(120, 21)
         Me.ComboBox4.Name = "ComboBox4"
-        Me.ComboBox4.Size = New System.Drawing.Size(140, 21)
         Me.ComboBox4.TabIndex = 28
         '
         'ComboBox5
         '
-        Me.ComboBox5.Location = New System.Drawing.Point(762, 121)
+        Me.ComboBox5.Location = New System.Drawing.Point(480, 12)
+        Me.ComboBox5.Size = New System.Drawing.Size(260, 21)
         Me.ComboBox5.Name = "ComboBox5"
-        Me.ComboBox5.Size = New System.Drawing.Size(140, 21)
         Me.ComboBox5.TabIndex = 29
         '
         'Button1
         '
-        Me.Button1.Location = New System.Drawing.Point(12, 150)
+        Me.Button1.Location = New System.Drawing.Point(580, 368)
+        Me.Button1.Size = New System.Drawing.Size(170, 25)
+        Me.Button1.Text = "Esegui sulla tessera"
         Me.Button1.Name = "Button1"
-        Me.Button1.Size = New System.Drawing.Size(140, 23)
         Me.Button1.TabIndex = 30
-        Me.Button1.Text = "Button1"
         Me.Button1.UseVisualStyleBackColor = True
         '
         'Button2
         '
-        Me.Button2.Location = New System.Drawing.Point(162, 150)
+        Me.Button2.Location = New System.Drawing.Point(10, 45)
+        Me.Button2.Size = New System.Drawing.Size(115, 23)
+        Me.Button2.Text = "Prodotti GOLD"
         Me.Button2.Name = "Button2"
-        Me.Button2.Size = New System.Drawing.Size(140, 23)
         Me.Button2.TabIndex = 31
-        Me.Button2.Text = "Button2"
         Me.Button2.UseVisualStyleBackColor = True
         '
         'Button3
         '
-        Me.Button3.Location = New System.Drawing.Point(312, 150)
+        Me.Button3.Location = New System.Drawing.Point(10, 75)
+        Me.Button3.Size = New System.Drawing.Size(115, 23)
+        Me.Button3.Text = "Prodotti SILVER"
         Me.Button3.Name = "Button3"
-        Me.Button3.Size = New System.Drawing.Size(140, 23)
         Me.Button3.TabIndex = 32
-        Me.Button3.Text = "Button3"
         Me.Button3.UseVisualStyleBackColor = True
         '
         'Button4
         '
-        Me.Button4.Location = New System.Drawing.Point(462, 150)
+        Me.Button4.Location = New System.Drawing.Point(10, 105)
+        Me.Button4.Size = New System.Drawing.Size(115, 23)
+        Me.Button4.Text = "Prodotti IVORY"
         Me.Button4.Name = "Button4"
-        Me.Button4.Size = New System.Drawing.Size(140, 23)
         Me.Button4.TabIndex = 33
-        Me.Button4.Text = "Button4"
         Me.Button4.UseVisualStyleBackColor = True
         '
         'Button5
         '
-        Me.Button5.Location = New System.Drawing.Point(612, 150)
+        Me.Button5.Location = New System.Drawing.Point(190, 45)
+        Me.Button5.Size = New System.Drawing.Size(115, 23)
+        Me.Button5.Text = "Servizi GOLD"
         Me.Button5.Name = "Button5"
-        Me.Button5.Size = New System.Drawing.Size(140, 23)
         Me.Button5.TabIndex = 34
-        Me.Button5.Text = "Button5"
         Me.Button5.UseVisualStyleBackColor = True
         '
         'Button6
         '
-        Me.Button6.Location = New System.Drawing.Point(762, 150)
+        Me.Button6.Location = New System.Drawing.Point(190, 75)
+        Me.Button6.Size = New System.Drawing.Size(115, 23)
+        Me.Button6.Text = "Servizi SILVER"
         Me.Button6.Name = "Button6"
-        Me.Button6.Size = New System.Drawing.Size(140, 23)
         Me.Button6.TabIndex = 35
-        Me.Button6.Text = "Button6"
         Me.Button6.UseVisualStyleBackColor = True
         '
         'Button7
         '
-        Me.Button7.Location = New System.Drawing.Point(12, 181)
+        Me.Button7.Location = New System.Drawing.Point(190, 105)
+        Me.Button7.Size = New System.Drawing.Size(115, 23)
+        Me.Button7.Text = "Servizi IVORY"
         Me.Button7.Name = "Button7"
-        Me.Button7.Size = New System.Drawing.Size(140, 23)
         Me.Button7.TabIndex = 36
-        Me.Button7.Text = "Button7"
         Me.Button7.UseVisualStyleBackColor = True
         '
         'Button8
         '
-        Me.Button8.Location = New System.Drawing.Point(162, 181)
+        Me.Button8.Location = New System.Drawing.Point(370, 45)
+        Me.Button8.Size = New System.Drawing.Size(115, 23)
+        Me.Button8.Text = "Bonus GOLD"
         Me.Button8.Name = "Button8"
-        Me.Button8.Size = New System.Drawing.Size(140, 23)
         Me.Button8.TabIndex = 37
-        Me.Button8.Text = "Button8"
         Me.Button8.UseVisualStyleBackColor = True
         '
         'Button9
         '
-        Me.Button9.Location = New System.Drawing.Point(312, 181)
+        Me.Button9.Location = New System.Drawing.Point(370, 75)
+        Me.Button9.Size = New System.Drawing.Size(115, 23)
+        Me.Button9.Text = "Bonus SILVER"
         Me.Button9.Name = "Button9"
-        Me.Button9.Size = New System.Drawing.Size(140, 23)
         Me.Button9.TabIndex = 38
-        Me.Button9.Text = "Button9"
         Me.Button9.UseVisualStyleBackColor = True
         '
         'Button10
         '
-        Me.Button10.Location = New System.Drawing.Point(462, 181)
+        Me.Button10.Location = New System.Drawing.Point(370, 105)
+        Me.Button10.Size = New System.Drawing.Size(115, 23)
+        Me.Button10.Text = "Bonus IVORY"
         Me.Button10.Name = "Button10"
-        Me.Button10.Size = New System.Drawing.Size(140, 23)
         Me.Button10.TabIndex = 39
-        Me.Button10.Text = "Button10"
         Me.Button10.UseVisualStyleBackColor = True
         '
         'Button11
         '
-        Me.Button11.Location = New System.Drawing.Point(612, 181)
+        Me.Button11.Location = New System.Drawing.Point(10, 140)
+        Me.Button11.Size = New System.Drawing.Size(115, 23)
+        Me.Button11.Text = "STAR"
         Me.Button11.Name = "Button11"
-        Me.Button11.Size = New System.Drawing.Size(140, 23)
         Me.Button11.TabIndex = 40
-        Me.Button11.Text = "Button11"
         Me.Button11.UseVisualStyleBackColor = True
         '
         'Button12
         '
-        Me.Button12.Location = New System.Drawing.Point(762, 181)
+        Me.Button12.Location = New System.Drawing.Point(550, 45)
+        Me.Button12.Size = New System.Drawing.Size(115, 23)
+        Me.Button12.Text = "Totale GOLD"
         Me.Button12.Name = "Button12"
-        Me.Button12.Size = New System.Drawing.Size(140, 23)
         Me.Button12.TabIndex = 41
-        Me.Button12.Text = "Button12"
         Me.Button12.UseVisualStyleBackColor = True
         '
         'Button13
         '
-        Me.Button13.Location = New System.Drawing.Point(12, 212)
+        Me.Button13.Location = New System.Drawing.Point(550, 105)
+        Me.Button13.Size = New System.Drawing.Size(115, 23)
+        Me.Button13.Text = "Totale IVORY"
         Me.Button13.Name = "Button13"
-        Me.Button13.Size = New System.Drawing.Size(140, 23)
         Me.Button13.TabIndex = 42
-        Me.Button13.Text = "Button13"
         Me.Button13.UseVisualStyleBackColor = True
         '
         'Button14
         '
-        Me.Button14.Location = New System.Drawing.Point(162, 212)
+        Me.Button14.Location = New System.Drawing.Point(550, 75)
+        Me.Button14.Size = New System.Drawing.Size(115, 23)
+        Me.Button14.Text = "Totale SILVER"
         Me.Button14.Name = "Button14"
-        Me.Button14.Size = New System.Drawing.Size(140, 23)
         Me.Button14.TabIndex = 43
-        Me.Button14.Text = "Button14"
         Me.Button14.UseVisualStyleBackColor = True
         '
         'Button15
         '
-        Me.Button15.Location = New System.Drawing.Point(312, 212)
+        Me.Button15.Location = New System.Drawing.Point(126, 145)
+        Me.Button15.Size = New System.Drawing.Size(228, 25)
+        Me.Button15.Text = "Tutti i punti"
         Me.Button15.Name = "Button15"
-        Me.Button15.Size = New System.Drawing.Size(140, 23)
         Me.Button15.TabIndex = 44
-        Me.Button15.Text = "Button15"
         Me.Button15.UseVisualStyleBackColor = True
         '
         'Button16
         '
-        Me.Button16.Location = New System.Drawing.Point(462, 212)
+        Me.Button16.Location = New System.Drawing.Point(126, 145)
+        Me.Button16.Size = New System.Drawing.Size(228, 25)
+        Me.Button16.Text = "Tutti i punti"
         Me.Button16.Name = "Button16"
-        Me.Button16.Size = New System.Drawing.Size(140, 23)
         Me.Button16.TabIndex = 45
-        Me.Button16.Text = "Button16"
         Me.Button16.UseVisualStyleBackColor = True
         '
         'Button17
         '
-        Me.Button17.Location = New System.Drawing.Point(612, 212)
+        Me.Button17.Location = New System.Drawing.Point(8, 145)
+        Me.Button17.Size = New System.Drawing.Size(110, 25)
+        Me.Button17.Text = "Star"
         Me.Button17.Name = "Button17"
-        Me.Button17.Size = New System.Drawing.Size(140, 23)
         Me.Button17.TabIndex = 46
-        Me.Button17.Text = "Button17"
         Me.Button17.UseVisualStyleBackColor = True
         '
         'Button18
         '
-        Me.Button18.Location = New System.Drawing.Point(762, 212)
+        Me.Button18.Location = New System.Drawing.Point(8, 20)
+        Me.Button18.Size = New System.Drawing.Size(94, 23)
+        Me.Button18.Text = "Gold"
         Me.Button18.Name = "Button18"
-        Me.Button18.Size = New System.Drawing.Size(140, 23)
         Me.Button18.TabIndex = 47
-        Me.Button18.Text = "Button18"
         Me.Button18.UseVisualStyleBackColor = True
         '
         'Button19
         '
-        Me.Button19.Location = New System.Drawing.Point(12, 243)
+        Me.Button19.Location = New System.Drawing.Point(8, 49)
+        Me.Button19.Size = New System.Drawing.Size(94, 23)
+        Me.Button19.Text = "Silver"
         Me.Button19.Name = "Button19"
-        Me.Button19.Size = New System.Drawing.Size(140, 23)
         Me.Button19.TabIndex = 48
-        Me.Button19.Text = "Button19"
         Me.Button19.UseVisualStyleBackColor = True
         '
         'Button20
         '
-        Me.Button20.Location = New System.Drawing.Point(162, 243)
+        Me.Button20.Location = New System.Drawing.Point(8, 78)
+        Me.Button20.Size = New System.Drawing.Size(94, 23)
+        Me.Button20.Text = "Ivory"
         Me.Button20.Name = "Button20"
-        Me.Button20.Size = New System.Drawing.Size(140, 23)
         Me.Button20.TabIndex = 49
-        Me.Button20.Text = "Button20"
         Me.Button20.UseVisualStyleBackColor = True
         '
         'Button21
         '
-        Me.Button21.Location = New System.Drawing.Point(312, 243)
+        Me.Button21.Location = New System.Drawing.Point(8, 78)
+        Me.Button21.Size = New System.Drawing.Size(94, 23)
+        Me.Button21.Text = "Ivory"
         Me.Button21.Name = "Button21"
-        Me.Button21.Size = New System.Drawing.Size(140, 23)
         Me.Button21.TabIndex = 50
-        Me.Button21.Text = "Button21"
         Me.Button21.UseVisualStyleBackColor = True
         '
         'Button22
         '
-        Me.Button22.Location = New System.Drawing.Point(462, 243)
+        Me.Button22.Location = New System.Drawing.Point(8, 49)
+        Me.Button22.Size = New System.Drawing.Size(94, 23)
+        Me.Button22.Text = "Silver"
         Me.Button22.Name = "Button22"
-        Me.Button22.Size = New System.Drawing.Size(140, 23)
         Me.Button22.TabIndex = 51
-        Me.Button22.Text = "Button22"
         Me.Button22.UseVisualStyleBackColor = True
         '
         'Button23
         '
-        Me.Button23.Location = New System.Drawing.Point(612, 243)
+        Me.Button23.Location = New System.Drawing.Point(8, 20)
+        Me.Button23.Size = New System.Drawing.Size(94, 23)
+        Me.Button23.Text = "Gold"
         Me.Button23.Name = "Button23"
-        Me.Button23.Size = New System.Drawing.Size(140, 23)
         Me.Button23.TabIndex = 52
-        Me.Button23.Text = "Button23"
         Me.Button23.UseVisualStyleBackColor = True
         '
         'Button24
         '
-        Me.Button24.Location = New System.Drawing.Point(762, 243)
+        Me.Button24.Location = New System.Drawing.Point(8, 78)
+        Me.Button24.Size = New System.Drawing.Size(94, 23)
+        Me.Button24.Text = "Ivory"
         Me.Button24.Name = "Button24"
-        Me.Button24.Size = New System.Drawing.Size(140, 23)
         Me.Button24.TabIndex = 53
-        Me.Button24.Text = "Button24"
         Me.Button24.UseVisualStyleBackColor = True
         '
         'Button25
         '
-        Me.Button25.Location = New System.Drawing.Point(12, 274)
+        Me.Button25.Location = New System.Drawing.Point(8, 49)
+        Me.Button25.Size = New System.Drawing.Size(94, 23)
+        Me.Button25.Text = "Silver"
         Me.Button25.Name = "Button25"
-        Me.Button25.Size = New System.Drawing.Size(140, 23)
         Me.Button25.TabIndex = 54
-        Me.Button25.Text = "Button25"
         Me.Button25.UseVisualStyleBackColor = True
         '
         'Button26
         '
-        Me.Button26.Location = New System.Drawing.Point(162, 274)
+        Me.Button26.Location = New System.Drawing.Point(8, 20)
+        Me.Button26.Size = New System.Drawing.Size(94, 23)
+        Me.Button26.Text = "Gold"
         Me.Button26.Name = "Button26"
-        Me.Button26.Size = New System.Drawing.Size(140, 23)
         Me.Button26.TabIndex = 55
-        Me.Button26.Text = "Button26"
         Me.Button26.UseVisualStyleBackColor = True
         '
         'Button27
         '
-        Me.Button27.Location = New System.Drawing.Point(312, 274)
+        Me.Button27.Location = New System.Drawing.Point(8, 78)
+        Me.Button27.Size = New System.Drawing.Size(94, 23)
+        Me.Button27.Text = "Ivory"
         Me.Button27.Name = "Button27"
-        Me.Button27.Size = New System.Drawing.Size(140, 23)
         Me.Button27.TabIndex = 56
-        Me.Button27.Text = "Button27"
         Me.Button27.UseVisualStyleBackColor = True
         '
         'Button28
         '
-        Me.Button28.Location = New System.Drawing.Point(462, 274)
+        Me.Button28.Location = New System.Drawing.Point(8, 20)
+        Me.Button28.Size = New System.Drawing.Size(94, 23)
+        Me.Button28.Text = "Gold"
         Me.Button28.Name = "Button28"
-        Me.Button28.Size = New System.Drawing.Size(140, 23)
         Me.Button28.TabIndex = 57
-        Me.Button28.Text = "Button28"
         Me.Button28.UseVisualStyleBackColor = True
         '
         'Button29
         '
-        Me.Button29.Location = New System.Drawing.Point(612, 274)
+        Me.Button29.Location = New System.Drawing.Point(8, 49)
+        Me.Button29.Size = New System.Drawing.Size(94, 23)
+        Me.Button29.Text = "Silver"
         Me.Button29.Name = "Button29"
-        Me.Button29.Size = New System.Drawing.Size(140, 23)
         Me.Button29.TabIndex = 58
-        Me.Button29.Text = "Button29"
         Me.Button29.UseVisualStyleBackColor = True
         '
         'Button30
         '
-        Me.Button30.Location = New System.Drawing.Point(762, 274)
+        Me.Button30.Location = New System.Drawing.Point(8, 145)
+        Me.Button30.Size = New System.Drawing.Size(110, 25)
+        Me.Button30.Text = "Star"
         Me.Button30.Name = "Button30"
-        Me.Button30.Size = New System.Drawing.Size(140, 23)
         Me.Button30.TabIndex = 59
-        Me.Button30.Text = "Button30"
         Me.Button30.UseVisualStyleBackColor = True
         '
         'Button31
         '
-        Me.Button31.Location = New System.Drawing.Point(12, 305)
+        Me.Button31.Location = New System.Drawing.Point(8, 78)
+        Me.Button31.Size = New System.Drawing.Size(94, 23)
+        Me.Button31.Text = "Ivory"
         Me.Button31.Name = "Button31"
-        Me.Button31.Size = New System.Drawing.Size(140, 23)
         Me.Button31.TabIndex = 60
-        Me.Button31.Text = "Button31"
         Me.Button31.UseVisualStyleBackColor = True
         '
         'Button32
         '
-        Me.Button32.Location = New System.Drawing.Point(162, 305)
+        Me.Button32.Location = New System.Drawing.Point(8, 49)
+        Me.Button32.Size = New System.Drawing.Size(94, 23)
+        Me.Button32.Text = "Silver"
         Me.Button32.Name = "Button32"
-        Me.Button32.Size = New System.Drawing.Size(140, 23)
         Me.Button32.TabIndex = 61
-        Me.Button32.Text = "Button32"
         Me.Button32.UseVisualStyleBackColor = True
         '
         'Button33
         '
-        Me.Button33.Location = New System.Drawing.Point(312, 305)
+        Me.Button33.Location = New System.Drawing.Point(8, 20)
+        Me.Button33.Size = New System.Drawing.Size(94, 23)
+        Me.Button33.Text = "Gold"
         Me.Button33.Name = "Button33"
-        Me.Button33.Size = New System.Drawing.Size(140, 23)
         Me.Button33.TabIndex = 62
-        Me.Button33.Text = "Button33"
         Me.Button33.UseVisualStyleBackColor = True
         '
         'Button34
         '
-        Me.Button34.Location = New System.Drawing.Point(462, 305)
+        Me.Button34.Location = New System.Drawing.Point(8, 78)
+        Me.Button34.Size = New System.Drawing.Size(94, 23)
+        Me.Button34.Text = "Ivory"
         Me.Button34.Name = "Button34"
-        Me.Button34.Size = New System.Drawing.Size(140, 23)
         Me.Button34.TabIndex = 63
-        Me.Button34.Text = "Button34"
         Me.Button34.UseVisualStyleBackColor = True
         '
         'Button35
         '
-        Me.Button35.Location = New System.Drawing.Point(612, 305)
+        Me.Button35.Location = New System.Drawing.Point(8, 49)
+        Me.Button35.Size = New System.Drawing.Size(94, 23)
+        Me.Button35.Text = "Silver"
         Me.Button35.Name = "Button35"
-        Me.Button35.Size = New System.Drawing.Size(140, 23)
         Me.Button35.TabIndex = 64
-        Me.Button35.Text = "Button35"
         Me.Button35.UseVisualStyleBackColor = True
         '
         'Button36
         '
-        Me.Button36.Location = New System.Drawing.Point(762, 305)
+        Me.Button36.Location = New System.Drawing.Point(8, 20)
+        Me.Button36.Size = New System.Drawing.Size(94, 23)
+        Me.Button36.Text = "Gold"
         Me.Button36.Name = "Button36"
-        Me.Button36.Size = New System.Drawing.Size(140, 23)
         Me.Button36.TabIndex = 65
-        Me.Button36.Text = "Button36"
         Me.Button36.UseVisualStyleBackColor = True
         '
         'PictureBox14
         '
-        Me.PictureBox14.Location = New System.Drawing.Point(12, 336)
+        Me.PictureBox14.Location = New System.Drawing.Point(700, 40)
+        Me.PictureBox14.Size = New System.Drawing.Size(16, 16)
+        Me.PictureBox14.Visible = False
         Me.PictureBox14.Name = "PictureBox14"
-        Me.PictureBox14.Size = New System.Drawing.Size(32, 32)
         Me.PictureBox14.TabIndex = 66
         Me.PictureBox14.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         '
         'PictureBox15
         '
-        Me.PictureBox15.Location = New System.Drawing.Point(162, 336)
+        Me.PictureBox15.Location = New System.Drawing.Point(720, 40)
+        Me.PictureBox15.Size = New System.Drawing.Size(16, 16)
+        Me.PictureBox15.Visible = False
         Me.PictureBox15.Name = "PictureBox15"
-        Me.PictureBox15.Size = New System.Drawing.Size(32, 32)
         Me.PictureBox15.TabIndex = 67
         Me.PictureBox15.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         '
         'GroupBox1
         '
-        Me.GroupBox1.Location = New System.Drawing.Point(312, 336)
+        Me.GroupBox1.Location = New System.Drawing.Point(12, 70)
+        Me.GroupBox1.Size = New System.Drawing.Size(738, 290)
+        Me.GroupBox1.Text = "Tessera"
+        Me.GroupBox1.Controls.Add(Me.Label23)
+        Me.GroupBox1.Controls.Add(Me.Button2)
+        Me.GroupBox1.Controls.Add(Me.TextBox2)
+        Me.GroupBox1.Controls.Add(Me.Button3)
+        Me.GroupBox1.Controls.Add(Me.TextBox3)
+        Me.GroupBox1.Controls.Add(Me.Button4)
+        Me.GroupBox1.Controls.Add(Me.TextBox4)
+        Me.GroupBox1.Controls.Add(Me.Button5)
+        Me.GroupBox1.Controls.Add(Me.TextBox5)
+        Me.GroupBox1.Controls.Add(Me.Button6)
+        Me.GroupBox1.Controls.Add(Me.TextBox6)
+        Me.GroupBox1.Controls.Add(Me.Button7)
+        Me.GroupBox1.Controls.Add(Me.TextBox7)
+        Me.GroupBox1.Controls.Add(Me.Button8)
+        Me.GroupBox1.Controls.Add(Me.TextBox8)
+        Me.GroupBox1.Controls.Add(Me.Button9)
+        Me.GroupBox1.Controls.Add(Me.TextBox10)
+        Me.GroupBox1.Controls.Add(Me.Button10)
+        Me.GroupBox1.Controls.Add(Me.TextBox11)
+        Me.GroupBox1.Controls.Add(Me.Button12)
+        Me.GroupBox1.Controls.Add(Me.TextBox14)
+        Me.GroupBox1.Controls.Add(Me.Button14)
+        Me.GroupBox1.Controls.Add(Me.TextBox15)
+        Me.GroupBox1.Controls.Add(Me.Button13)
+        Me.GroupBox1.Controls.Add(Me.TextBox16)
+        Me.GroupBox1.Controls.Add(Me.Button11)
+        Me.GroupBox1.Controls.Add(Me.TextBox12)
+        Me.GroupBox1.Controls.Add(Me.Label20)
+        Me.GroupBox1.Controls.Add(Me.TextBox13)
         Me.GroupBox1.Name = "GroupBox1"
-        Me.GroupBox1.Size = New System.Drawing.Size(140, 40)
         Me.GroupBox1.TabIndex = 68
-        Me.GroupBox1.Text = "GroupBox1"
         '
         'GroupBox8
         '
-        Me.GroupBox8.Location = New System.Drawing.Point(462, 336)
+        Me.GroupBox8.Location = New System.Drawing.Point(388, 405)
+        Me.GroupBox8.Size = New System.Drawing.Size(362, 185)
+        Me.GroupBox8.Text = "Azzera i punti di tutte le tessere"
+        Me.GroupBox8.Controls.Add(Me.GroupBox15)
+        Me.GroupBox8.Controls.Add(Me.GroupBox14)
+        Me.GroupBox8.Controls.Add(Me.GroupBox13)
+        Me.GroupBox8.Controls.Add(Me.Button30)
+        Me.GroupBox8.Controls.Add(Me.Button15)
         Me.GroupBox8.Name = "GroupBox8"
-        Me.GroupBox8.Size = New System.Drawing.Size(140, 40)
         Me.GroupBox8.TabIndex = 69
-        Me.GroupBox8.Text = "GroupBox8"
         '
         'GroupBox9
         '
-        Me.GroupBox9.Location = New System.Drawing.Point(612, 336)
+        Me.GroupBox9.Location = New System.Drawing.Point(12, 405)
+        Me.GroupBox9.Size = New System.Drawing.Size(362, 185)
+        Me.GroupBox9.Text = "Azzera i punti della tessera"
+        Me.GroupBox9.Controls.Add(Me.GroupBox10)
+        Me.GroupBox9.Controls.Add(Me.GroupBox11)
+        Me.GroupBox9.Controls.Add(Me.GroupBox12)
+        Me.GroupBox9.Controls.Add(Me.Button17)
+        Me.GroupBox9.Controls.Add(Me.Button16)
         Me.GroupBox9.Name = "GroupBox9"
-        Me.GroupBox9.Size = New System.Drawing.Size(140, 40)
         Me.GroupBox9.TabIndex = 70
-        Me.GroupBox9.Text = "GroupBox9"
         '
         'GroupBox10
         '
-        Me.GroupBox10.Location = New System.Drawing.Point(762, 336)
+        Me.GroupBox10.Location = New System.Drawing.Point(8, 20)
+        Me.GroupBox10.Size = New System.Drawing.Size(110, 112)
+        Me.GroupBox10.Text = "Prodotti"
+        Me.GroupBox10.Controls.Add(Me.Button18)
+        Me.GroupBox10.Controls.Add(Me.Button19)
+        Me.GroupBox10.Controls.Add(Me.Button20)
         Me.GroupBox10.Name = "GroupBox10"
-        Me.GroupBox10.Size = New System.Drawing.Size(140, 40)
         Me.GroupBox10.TabIndex = 71
-        Me.GroupBox10.Text = "GroupBox10"
         '
         'GroupBox11
         '
-        Me.GroupBox11.Location = New System.Drawing.Point(12, 384)
+        Me.GroupBox11.Location = New System.Drawing.Point(126, 20)
+        Me.GroupBox11.Size = New System.Drawing.Size(110, 112)
+        Me.GroupBox11.Text = "Servizi"
+        Me.GroupBox11.Controls.Add(Me.Button23)
+        Me.GroupBox11.Controls.Add(Me.Button22)
+        Me.GroupBox11.Controls.Add(Me.Button21)
         Me.GroupBox11.Name = "GroupBox11"
-        Me.GroupBox11.Size = New System.Drawing.Size(140, 40)
         Me.GroupBox11.TabIndex = 72
-        Me.GroupBox11.Text = "GroupBox11"
         '
         'GroupBox12
         '
-        Me.GroupBox12.Location = New System.Drawing.Point(162, 384)
+        Me.GroupBox12.Location = New System.Drawing.Point(244, 20)
+        Me.GroupBox12.Size = New System.Drawing.Size(110, 112)
+        Me.GroupBox12.Text = "Bonus"
+        Me.GroupBox12.Controls.Add(Me.Button26)
+        Me.GroupBox12.Controls.Add(Me.Button25)
+        Me.GroupBox12.Controls.Add(Me.Button24)
         Me.GroupBox12.Name = "GroupBox12"
-        Me.GroupBox12.Size = New System.Drawing.Size(140, 40)
         Me.GroupBox12.TabIndex = 73
-        Me.GroupBox12.Text = "GroupBox12"
         '
         'GroupBox13
         '
-        Me.GroupBox13.Location = New System.Drawing.Point(312, 384)
+        Me.GroupBox13.Location = New System.Drawing.Point(244, 20)
+        Me.GroupBox13.Size = New System.Drawing.Size(110, 112)
+        Me.GroupBox13.Text = "Bonus"
+        Me.GroupBox13.Controls.Add(Me.Button28)
+        Me.GroupBox13.Controls.Add(Me.Button29)
+        Me.GroupBox13.Controls.Add(Me.Button27)
         Me.GroupBox13.Name = "GroupBox13"
-        Me.GroupBox13.Size = New System.Drawing.Size(140, 40)
         Me.GroupBox13.TabIndex = 74
-        Me.GroupBox13.Text = "GroupBox13"
         '
         'GroupBox14
         '
-        Me.GroupBox14.Location = New System.Drawing.Point(462, 384)
+        Me.GroupBox14.Location = New System.Drawing.Point(126, 20)
+        Me.GroupBox14.Size = New System.Drawing.Size(110, 112)
+        Me.GroupBox14.Text = "Servizi"
+        Me.GroupBox14.Controls.Add(Me.Button33)
+        Me.GroupBox14.Controls.Add(Me.Button32)
+        Me.GroupBox14.Controls.Add(Me.Button31)
         Me.GroupBox14.Name = "GroupBox14"
-        Me.GroupBox14.Size = New System.Drawing.Size(140, 40)
         Me.GroupBox14.TabIndex = 75
-        Me.GroupBox14.Text = "GroupBox14"
         '
         'GroupBox15
         '
-        Me.GroupBox15.Location = New System.Drawing.Point(612, 384)
+        Me.GroupBox15.Location = New System.Drawing.Point(8, 20)
+        Me.GroupBox15.Size = New System.Drawing.Size(110, 112)
+        Me.GroupBox15.Text = "Prodotti"
+        Me.GroupBox15.Controls.Add(Me.Button36)
+        Me.GroupBox15.Controls.Add(Me.Button35)
+        Me.GroupBox15.Controls.Add(Me.Button34)
         Me.GroupBox15.Name = "GroupBox15"
-        Me.GroupBox15.Size = New System.Drawing.Size(140, 40)
         Me.GroupBox15.TabIndex = 76
-        Me.GroupBox15.Text = "GroupBox15"
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.ClientSize = New System.Drawing.Size(1000, 436)
-        Me.Controls.Add(Me.ComboBox3)
-        Me.Controls.Add(Me.ComboBox2)
-        Me.Controls.Add(Me.ComboBox1)
-        Me.Controls.Add(Me.Button1)
-        Me.Controls.Add(Me.Label17)
+        Me.ClientSize = New System.Drawing.Size(762, 600)
         Me.Controls.Add(Me.Label16)
-        Me.Controls.Add(Me.Label18)
+        Me.Controls.Add(Me.TextBox1)
+        Me.Controls.Add(Me.Label17)
         Me.Controls.Add(Me.ComboBox4)
+        Me.Controls.Add(Me.Label18)
         Me.Controls.Add(Me.ComboBox5)
         Me.Controls.Add(Me.Label19)
-        Me.Controls.Add(Me.Label20)
-        Me.Controls.Add(Me.Label21)
         Me.Controls.Add(Me.Label22)
-        Me.Controls.Add(Me.GroupBox8)
-        Me.Controls.Add(Me.Button15)
-        Me.Controls.Add(Me.Button16)
-        Me.Controls.Add(Me.Button17)
+        Me.Controls.Add(Me.GroupBox1)
+        Me.Controls.Add(Me.Label21)
+        Me.Controls.Add(Me.ComboBox1)
+        Me.Controls.Add(Me.Label24)
+        Me.Controls.Add(Me.ComboBox2)
+        Me.Controls.Add(Me.Label25)
+        Me.Controls.Add(Me.ComboBox3)
+        Me.Controls.Add(Me.Button1)
         Me.Controls.Add(Me.GroupBox9)
-        Me.Controls.Add(Me.GroupBox12)
-        Me.Controls.Add(Me.GroupBox11)
-        Me.Controls.Add(Me.Button21)
-        Me.Controls.Add(Me.Button22)
-        Me.Controls.Add(Me.Button23)
-        Me.Controls.Add(Me.GroupBox10)
-        Me.Controls.Add(Me.Button20)
-        Me.Controls.Add(Me.Button19)
-        Me.Controls.Add(Me.Button18)
-        Me.Controls.Add(Me.GroupBox13)
-        Me.Controls.Add(Me.Button27)
-        Me.Controls.Add(Me.Button28)
-        Me.Controls.Add(Me.Button29)
-        Me.Controls.Add(Me.Button30)
-        Me.Controls.Add(Me.GroupBox14)
-        Me.Controls.Add(Me.Button31)
-        Me.Controls.Add(Me.Button32)
-        Me.Controls.Add(Me.Button33)
-        Me.Controls.Add(Me.GroupBox15)
-        Me.Controls.Add(Me.Button34)
-        Me.Controls.Add(Me.Button35)
-        Me.Controls.Add(Me.Button36)
-        Me.Controls.Add(Me.Button24)
-        Me.Controls.Add(Me.Button26)
-        Me.Controls.Add(Me.Button25)
+        Me.Controls.Add(Me.GroupBox8)
         Me.Controls.Add(Me.PictureBox14)
         Me.Controls.Add(Me.PictureBox15)
-        Me.Controls.Add(Me.Label23)
-        Me.Controls.Add(Me.Label24)
-        Me.Controls.Add(Me.Label25)
-        Me.Controls.Add(Me.TextBox1)
-        Me.Controls.Add(Me.GroupBox1)
-        Me.Controls.Add(Me.TextBox2)
-        Me.Controls.Add(Me.TextBox13)
-        Me.Controls.Add(Me.TextBox11)
-        Me.Controls.Add(Me.TextBox10)
-        Me.Controls.Add(Me.TextBox8)
-        Me.Controls.Add(Me.TextBox7)
-        Me.Controls.Add(Me.TextBox6)
-        Me.Controls.Add(Me.TextBox5)
-        Me.Controls.Add(Me.TextBox4)
-        Me.Controls.Add(Me.TextBox3)
-        Me.Controls.Add(Me.TextBox14)
-        Me.Controls.Add(Me.TextBox15)
-        Me.Controls.Add(Me.TextBox16)
-        Me.Controls.Add(Me.Button2)
-        Me.Controls.Add(Me.Button3)
-        Me.Controls.Add(Me.Button4)
-        Me.Controls.Add(Me.Button5)
-        Me.Controls.Add(Me.Button6)
-        Me.Controls.Add(Me.Button7)
-        Me.Controls.Add(Me.Button8)
-        Me.Controls.Add(Me.Button9)
-        Me.Controls.Add(Me.Button10)
-        Me.Controls.Add(Me.Button11)
-        Me.Controls.Add(Me.Button12)
-        Me.Controls.Add(Me.Button13)
-        Me.Controls.Add(Me.Button14)
-        Me.Controls.Add(Me.TextBox12)
         Me.Name = "TessereFidelity"
         Me.Text = "Tessere Fidelity"
         Me.ResumeLayout(False)

@@ -1,7 +1,8 @@
 Partial Public Class zTessereFidelity
     Inherits System.Windows.Forms.Form
 
-    Private objConnection, objConnectionbis As MySql.Data.MySqlClient.MySqlConnection
+    Private objConnection As New MySql.Data.MySqlClient.MySqlConnection("Data Source=" & Principale.TextBoxiIndirizzo.Text & ";Database=" & Principale.TextBoxiDatabase.Text & ";User=" & Principale.TextBoxiUser.Text & ";Password=" & Principale.TextBoxiPassword.Text & ";Connect Timeout=30;")
+    Private objConnectionbis As New MySql.Data.MySqlClient.MySqlConnection(objConnection.ConnectionString)
     Private NUMEROCARTA As String
     Friend WithEvents Label22 As System.Windows.Forms.Label
     Friend WithEvents ComboBox5 As System.Windows.Forms.ComboBox
@@ -122,6 +123,35 @@ Partial Public Class zTessereFidelity
         ComboBox3.Items.Add("SCALA")
         ComboBox3.Items.Add("SCARICA")
         ComboBox3.SelectedIndex = 0
+    End Sub
+
+    ' The lists filled once the form is on screen, as TessereFidelity fills them.
+    Private Sub zTessereFidelity_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
+        riempiRIFERIMENTO()
+        riempiTIPOLOGIA()
+        riempiOPERAZIONI()
+        riempiTESSERE()
+        Label23.Text = ""
+    End Sub
+
+    ' A card code typed (or read by the scanner) and Enter: the card is loaded when exactly one
+    ' card has it, as in TessereFidelity.
+    Private Sub TextBox1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox1.KeyPress
+        If Not IsNumeric(e.KeyChar) And Asc(e.KeyChar) <> 13 And Asc(e.KeyChar) <> 8 And Asc(e.KeyChar) <> 44 Then
+            e.Handled = True
+        ElseIf Asc(e.KeyChar) = 13 Then
+            If objConnection.State = ConnectionState.Closed Then objConnection.Open()
+            Dim objCommand As New MySql.Data.MySqlClient.MySqlCommand("SELECT count(*) FROM TessereFidelity WHERE CODICE=@codice", objConnection)
+            objCommand.Parameters.AddWithValue("@codice", TextBox1.Text)
+            If objCommand.ExecuteScalar() = 1 Then
+                caricadatifidelity()
+                ComboBox4.Text = ""
+                ComboBox5.Text = ""
+            Else
+                GroupBox1.Visible = False
+            End If
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
+        End If
     End Sub
 
     ''' <summary>
