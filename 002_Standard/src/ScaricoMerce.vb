@@ -166,7 +166,7 @@ ErroreImpiegato:
 
     End Sub
 
-    Private Sub TextBox13_KeyPress(sender As Object, e As KeyPressEventArgs)
+    Private Sub TextBox13_KeyPress(sender As Object, e As KeyPressEventArgs) Handles TextBox13.KeyPress
         If Not IsNumeric(e.KeyChar) And Asc(e.KeyChar) <> 8 Then
             e.Handled = True
         End If
@@ -501,11 +501,13 @@ ErroreImpiegato:
         If Button3.Text = "Stampa EAN-13" Then
             zCodBarCreator.MdiParent = Principale
             zCodBarCreator.Show()
+            zCodBarCreator.TextBox1.Text = TextBox1.Text
         End If
 
         If Button3.Text = "Stampa UPC" Then
             zCodBarCreatorUPC.MdiParent = Principale
             zCodBarCreatorUPC.Show()
+            zCodBarCreatorUPC.TextBox1.Text = TextBox1.Text
         End If
 
     End Sub

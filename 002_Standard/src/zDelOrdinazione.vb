@@ -380,6 +380,7 @@ Err_Handler:
 
             objDataReader1 = objCommand1.ExecuteReader()
 
+            ReDim CLIENTE(numrig - 1)
             For I = 0 To numrig - 1
                 objDataReader1.Read()
                 ' A supplier with a company name shows as "Company (Surname Name)". Without one,

@@ -1,0 +1,333 @@
+Imports System.IO
+Imports MySql.Data.MySqlClient
+Imports NUnit.Framework
+
+' The warehouse jobs (Merce&Magazzini): goods loaded, changed, unloaded, moved, searched and deleted,
+' their history and statistics, the warehouses, the inventory and the barcodes, as a user works them
+' from Principale's menu, logged in, on the Access files and, for the z twins, on MariaDB after the
+' switch made through ServerRemoto's own code.
+<TestFixture>
+Public Class Magazzino
+
+    Private Const Server As String = "Data Source=127.0.0.1;Database=contabilita;User=ottica;Password=ottica;"
+
+    ' Merce&Magazzini > Carico Merce > Carico Semplice: a barcode of the suppliers' price list (Listini,
+    ' Upgrade.mdb) fills the goods' data, a new barcode is typed in; each is loaded into its warehouse.
+    ' The module check (ControlloIntegrità "Merce") refuses the item on a fresh install, so the test
+    ' begins behind it, opening the form the item opens.
+    <Test>
+    Public Sub CaricoSempliceDaListinoEMerceNuova()
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Accedi(messaggi)
+        Try
+            Sqlite("Database.mdb", "INSERT INTO Magazzino (Nome) VALUES ('Centrale'),('Vetrina')")
+            Sqlite("Upgrade.mdb", "INSERT INTO Listini (CODBAR,Linea,Modello,Calibro,Ponte,Asta,Colore,Tipologia,CODEST,PrezzoA,PrezzoV,Fornitore) VALUES ('4006381333931','Classic','RB2140','50','22','150','Nero','SOLE','RB2140-901',60,130,'Ray')")
+            Premi(principale, "ToolStripMenuItem1")
+            StringAssert.StartsWith("Riscontrato grave errore nel Database!", messaggi.Single())
+            messaggi.Clear()
+            Dim carico As Form = Apri("CaricoMerce")
+            Carica(carico, "4006381333931", Nothing, "Vetrina", "3")
+            Carica(carico, "8001234567897", "Astuccio", "Centrale", "5")
+            Assert.AreEqual({"La merce è stata caricata.", "La merce è stata caricata."}, messaggi.ToArray())
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual("4006381333931|CODINT(1)|RB2140|60.0|130.0|SOLE|Ray|Vetrina|3.0" & vbLf & "8001234567897||Astuccio|0.0|0.0|||Centrale|5.0",
+                        Sqlite("Database.mdb", "SELECT CODBAR,CODINT,Campo1,Campo2,Campo7,Campo10,FornitoreNome,Magazzino.Nome,Quantita FROM Merce JOIN Movimenti ON Movimenti.Merce=Merce.ID JOIN Magazzino ON Magazzino.ID=Magazzino2 WHERE Tipologia='CARICO' ORDER BY Merce.ID"))
+        Assert.AreEqual("RB2140|130.0|22" & vbLf & "Astuccio|0.0|", Sqlite("Database.mdb", "SELECT Nome,PrezzoV,IVAConsigliata FROM Materiale ORDER BY Merce"))
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+    End Sub
+
+    ' The same on MariaDB (zCaricoMerce), the price list still read from Upgrade.mdb.
+    <Test>
+    Public Sub CaricoSempliceDaListinoEMerceNuovaSuMySql()
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Accedi(messaggi)
+        Try
+            PassaAMySql(principale)
+            messaggi.Clear()
+            MySqlEsegui("INSERT INTO Magazzino (Nome) VALUES ('Centrale'),('Vetrina')")
+            Sqlite("Upgrade.mdb", "INSERT INTO Listini (CODBAR,Linea,Modello,Calibro,Ponte,Asta,Colore,Tipologia,CODEST,PrezzoA,PrezzoV,Fornitore) VALUES ('4006381333931','Classic','RB2140','50','22','150','Nero','SOLE','RB2140-901',60,130,'Ray')")
+            Premi(principale, "ToolStripMenuItem1")
+            Dim carico As Form = Modulo("zCaricoMerce")
+            Attendi(Function() carico.Visible)
+            Carica(carico, "4006381333931", Nothing, "Vetrina", "3")
+            Carica(carico, "8001234567897", "Astuccio", "Centrale", "5")
+            Assert.AreEqual({"La merce è stata caricata.", "La merce è stata caricata."}, messaggi.ToArray())
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual("4006381333931|CODINT(1)|RB2140|60|130|SOLE|Ray|Vetrina|3" & vbLf & "8001234567897||Astuccio|0|0|||Centrale|5",
+                        MySqlLeggi("SELECT CODBAR,CODINT,Campo1,Campo2,Campo7,Campo10,FornitoreNome,Magazzino.Nome,Quantita FROM Merce JOIN Movimenti ON Movimenti.Merce=Merce.ID JOIN Magazzino ON Magazzino.ID=Magazzino2 WHERE Tipologia='CARICO' ORDER BY Merce.ID"))
+        Assert.AreEqual("RB2140|130|22" & vbLf & "Astuccio|0|", MySqlLeggi("SELECT Nome,PrezzoV,IVAConsigliata FROM Materiale ORDER BY Merce"))
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+    End Sub
+
+    ' Carico Semplice > Genera Codice a Barre makes the first free EAN-13 code of the shop's own range
+    ' (100...); Stampa EAN-13 opens zCodBarCreator on it, whose Stampa prints the label to PDF.
+    <Test>
+    Public Sub CaricoSempliceGeneraEStampaIlCodiceABarre()
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Accedi(messaggi)
+        Dim pdf As String()
+        Try
+            Sqlite("Database.mdb", "INSERT INTO Magazzino (Nome) VALUES ('Centrale');INSERT INTO Merce (CODBAR,Campo1) VALUES ('1000000000009','Astuccio')")
+            Dim carico As Form = Apri("CaricoMerce") ' behind the module check, as in CaricoSempliceDaListinoEMerceNuova
+            CType(Casella(carico, "Button4"), Button).PerformClick()
+            Assert.AreEqual("1000000000016", Casella(carico, "TextBox1").Text)
+            CType(Casella(carico, "Button3"), Button).PerformClick()
+            Dim etichetta As Form = Modulo("zCodBarCreator")
+            Assert.AreEqual("1000000000016", Casella(etichetta, "TextBox1").Text)
+            pdf = StampaPdf(Sub() CType(Casella(etichetta, "Button1"), Button).PerformClick())
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual(1, pdf.Length, String.Join(" / ", messaggi))
+        Assert.AreEqual("Generando un Codice a Barre i dati visualizzati saranno cancellati." & vbCr & "Procedere?", messaggi(0))
+    End Sub
+
+    ' Merce&Magazzini > Carico Merce > Carico con Fattura: the coded lines of a received invoice loaded
+    ' into the warehouse picked, a code Merce does not hold made a new item, the uncoded line left out.
+    ' The item's module check refuses it on a fresh install, as for Carico Semplice; the test begins
+    ' behind it.
+    <Test>
+    Public Sub CaricoConFatturaCaricaLeRigheDellaFattura()
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Accedi(messaggi)
+        Try
+            Sqlite("Database.mdb", FatturaRicevuta())
+            Premi(principale, "ToolStripMenuItem2")
+            StringAssert.StartsWith("Riscontrato grave errore nel Database!", messaggi.Single())
+            messaggi.Clear()
+            CaricaFattura(Apri("CaricoMerceConFattura"))
+            Assert.AreEqual({"La merce è stata caricata."}, messaggi.ToArray())
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual("4006381333931|RB2140|Vetrina|2.0" & vbLf & "8001234567897|Astuccio|Vetrina|10.0",
+                        Sqlite("Database.mdb", "SELECT CODBAR,Campo1,Magazzino.Nome,Quantita FROM Merce JOIN Movimenti ON Movimenti.Merce=Merce.ID JOIN Magazzino ON Magazzino.ID=Magazzino2 WHERE Tipologia='CARICO' ORDER BY Merce.ID"))
+        Assert.AreEqual("Astuccio|1.5|22", Sqlite("Database.mdb", "SELECT Nome,PrezzoA,IVAConsigliata FROM Materiale"))
+    End Sub
+
+    ' The same on MariaDB (zCaricoMerceConFattura).
+    <Test>
+    Public Sub CaricoConFatturaCaricaLeRigheDellaFatturaSuMySql()
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Accedi(messaggi)
+        Try
+            PassaAMySql(principale)
+            messaggi.Clear()
+            MySqlEsegui(FatturaRicevuta())
+            Premi(principale, "ToolStripMenuItem2")
+            CaricaFattura(Modulo("zCaricoMerceConFattura"))
+            Assert.AreEqual({"La merce è stata caricata."}, messaggi.ToArray())
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual("4006381333931|RB2140|Vetrina|2" & vbLf & "8001234567897|Astuccio|Vetrina|10",
+                        MySqlLeggi("SELECT CODBAR,Campo1,Magazzino.Nome,Quantita FROM Merce JOIN Movimenti ON Movimenti.Merce=Merce.ID JOIN Magazzino ON Magazzino.ID=Magazzino2 WHERE Tipologia='CARICO' ORDER BY Merce.ID"))
+    End Sub
+
+    ' Merce&Magazzini > Modifica Merce: the item found by its barcode, its description and sale price
+    ' changed and saved; the price reaches its Materiale row, which the documents read.
+    <Test>
+    Public Sub ModificaMerceSalvaIDatiNuovi()
+        ModificaMerce(False)
+    End Sub
+
+    <Test>
+    Public Sub ModificaMerceSalvaIDatiNuoviSuMySql()
+        ModificaMerce(True)
+    End Sub
+
+    Private Shared Sub ModificaMerce(ByVal remota As Boolean)
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = AccediSu(messaggi, remota)
+        Try
+            Esegui(remota, DueMerci)
+            Premi(principale, "ModificaMerceToolStripMenuItem")
+            Dim scheda As Form = Modulo(If(remota, "zModMerce", "ModMerce"))
+            Casella(scheda, "TextBox1").Text = "4006381333931"
+            Assert.AreEqual("RB1|RB2140|22", String.Join("|", {"TextBox2", "TextBox3", "ComboBox4"}.Select(Function(n) Casella(scheda, n).Text)))
+            Casella(scheda, "TextBox3").Text = "RB2140 Nero"
+            Casella(scheda, "TextBox9").Text = "150"
+            CType(Casella(scheda, "Button1"), Button).PerformClick()
+            Assert.AreEqual({"La merce è stata modificata."}, messaggi.ToArray())
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual("RB2140 Nero|RB1|150" & vbLf & "Astuccio|AS1|5", Leggi(remota, "SELECT Campo1,CODINT,PrezzoV FROM Merce JOIN Materiale ON Materiale.Merce=Merce.ID ORDER BY Merce.ID").Replace(".0", ""))
+    End Sub
+
+    ' Merce&Magazzini > Elimina Merce: the item found by its barcode and, answered Yes, deleted with
+    ' its Materiale row and movements; the other item stays.
+    <Test>
+    Public Sub EliminaMerceLaTogliConIMovimenti()
+        EliminaMerce(False)
+    End Sub
+
+    <Test>
+    Public Sub EliminaMerceLaTogliConIMovimentiSuMySql()
+        EliminaMerce(True)
+    End Sub
+
+    Private Shared Sub EliminaMerce(ByVal remota As Boolean)
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = AccediSu(messaggi, remota)
+        Try
+            Esegui(remota, DueMerci)
+            Premi(principale, "EliminaMerceToolStripMenuItem")
+            Dim scheda As Form = Modulo(If(remota, "zEliminaMerce", "EliminaMerce"))
+            Casella(scheda, "TextBox1").Text = "4006381333931"
+            Assert.AreEqual("RB2140", Casella(scheda, "TextBox3").Text)
+            CType(Casella(scheda, "Button1"), Button).PerformClick()
+            Assert.AreEqual({"Eliminare la merce RB2140 e i suoi movimenti di magazzino?", "La merce è stata eliminata."}, messaggi.ToArray())
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual("2|Astuccio|1", Leggi(remota, "SELECT Merce.ID,Nome,(SELECT count(*) FROM Movimenti) FROM Merce JOIN Materiale ON Materiale.Merce=Merce.ID"))
+    End Sub
+
+    ' Merce&Magazzini > Scarico Merce: three of the five pieces loaded into Centrale unloaded by
+    ' barcode; the stock shown falls to two.
+    <Test>
+    Public Sub ScaricoMerceScaricaDalMagazzino()
+        ScaricoMerce(False)
+    End Sub
+
+    <Test>
+    Public Sub ScaricoMerceScaricaDalMagazzinoSuMySql()
+        ScaricoMerce(True)
+    End Sub
+
+    Private Shared Sub ScaricoMerce(ByVal remota As Boolean)
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = AccediSu(messaggi, remota)
+        Try
+            Esegui(remota, DueMerci)
+            Premi(principale, "ScaricoToolStripMenuItem")
+            Dim scarico As Form = Modulo(If(remota, "zScaricoMerce", "ScaricoMerce"))
+            Casella(scarico, "TextBox1").Text = "4006381333931"
+            Dim magazzini As ComboBox = Casella(scarico, "ComboBox1")
+            magazzini.SelectedIndex = magazzini.Items.IndexOf("Centrale")
+            Assert.AreEqual("RB2140|5", Casella(scarico, "TextBox3").Text & "|" & Casella(scarico, "TextBox14").Text)
+            Casella(scarico, "TextBox13").Text = "3"
+            CType(Casella(scarico, "Button1"), Button).PerformClick()
+            Assert.AreEqual({"La merce è stata scaricata."}, messaggi.ToArray())
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual("1|SCARICO|3|1", Leggi(remota, "SELECT Merce,Tipologia,Quantita,Magazzino2 FROM Movimenti WHERE Tipologia='SCARICO'").Replace(".0", ""))
+    End Sub
+
+    ' Two warehouses and two items, with their Materiale rows and a load each into Centrale.
+    Private Const DueMerci As String =
+        "INSERT INTO Magazzino (ID,Nome) VALUES (1,'Centrale'),(2,'Vetrina');" &
+        "INSERT INTO Merce (ID,CODBAR,CODINT,Campo1,Campo2,Campo7) VALUES (1,'4006381333931','RB1','RB2140',60,130),(2,'8001234567897','AS1','Astuccio',1,5);" &
+        "INSERT INTO Materiale (Nome,CodInterno,PrezzoV,PrezzoA,Merce,IVAConsigliata) VALUES ('RB2140','RB1',130,60,1,'22'),('Astuccio','AS1',5,1,2,'22');" &
+        "INSERT INTO Movimenti (Merce,Data,Tipologia,Quantita,Magazzino1,Magazzino2) VALUES (1,'2026-01-10','CARICO',5,1,1),(2,'2026-01-10','CARICO',8,1,1)"
+
+    ' The program started on fresh databases and logged in; on MariaDB after the switch when remota.
+    Private Shared Function AccediSu(ByVal messaggi As List(Of String), ByVal remota As Boolean) As Form
+        Dim principale As Form = Accedi(messaggi)
+        If remota Then
+            PassaAMySql(principale)
+            messaggi.Clear()
+        End If
+        Return principale
+    End Function
+
+    ' SQL run on the storage of the test: MariaDB when remota, else Database.mdb.
+    Private Shared Sub Esegui(ByVal remota As Boolean, ByVal sql As String)
+        If remota Then MySqlEsegui(sql) Else Sqlite("Database.mdb", sql)
+    End Sub
+
+    Private Shared Function Leggi(ByVal remota As Boolean, ByVal sql As String) As String
+        Return If(remota, MySqlLeggi(sql), Sqlite("Database.mdb", sql))
+    End Function
+
+    ' Two warehouses, an item, and a received invoice of three lines: the item, a new code, a
+    ' transport without code.
+    Friend Shared Function FatturaRicevuta() As String
+        Return "INSERT INTO Magazzino (Nome) VALUES ('Centrale'),('Vetrina');" &
+               "INSERT INTO Merce (CODBAR,CODINT,Campo1) VALUES ('4006381333931','','RB2140');" &
+               "INSERT INTO FattureR (ID,Numero,Giorno,Mese,Anno) VALUES (7,12,3,5,2026);" &
+               "INSERT INTO ClienteFatturaR (Fattura,RagSociale) VALUES (7,'Lenti Srl');" &
+               "INSERT INTO ContenutoFatturaR (Fattura,Descrizione,Quantità,PrezzoUni,AliquotaIVA,CODICE) VALUES (7,'RB2140',2,60,22,'4006381333931'),(7,'Astuccio',10,1.5,22,'8001234567897'),(7,'Trasporto',1,10,22,'')"
+    End Function
+
+    ' The invoice picked, the second warehouse, Carica Merce.
+    Private Shared Sub CaricaFattura(ByVal carico As Form)
+        Dim fatture As ComboBox = Casella(carico, "ComboBox1")
+        Assert.AreEqual({"N° 12 del 3/5/2026 - Lenti Srl"}, fatture.Items.Cast(Of Object).Select(Function(f) f.ToString()).ToArray())
+        fatture.SelectedIndex = 0
+        Assert.AreEqual(3, CType(Casella(carico, "DataGridView1"), DataGridView).Rows.Count)
+        CType(Casella(carico, "ComboBox2"), ComboBox).SelectedIndex = 1
+        CType(Casella(carico, "Button1"), Button).PerformClick()
+    End Sub
+
+    ' A barcode typed into the load form, its description where the goods are new, the warehouse
+    ' picked, the quantity, then Carica Merce.
+    Private Shared Sub Carica(ByVal carico As Form, ByVal codice As String, ByVal descrizione As String, ByVal magazzino As String, ByVal quantita As String)
+        Casella(carico, "TextBox1").Text = codice
+        If descrizione IsNot Nothing Then Casella(carico, "TextBox3").Text = descrizione
+        Dim magazzini As ComboBox = Casella(carico, "ComboBox1")
+        magazzini.SelectedIndex = magazzini.Items.IndexOf(magazzino)
+        Casella(carico, "TextBox13").Text = quantita
+        CType(Casella(carico, "Button1"), Button).PerformClick()
+    End Sub
+
+    ' What stampa prints through the print preview (its Stampa pressed, as a user does) on the
+    ' cups-pdf printer: the PDF files it becomes.
+    Private Shared Function StampaPdf(ByVal stampa As Action) As String()
+        Dim cartella As String = Path.Combine(Application.StartupPath, "StampeMagazzino")
+        If Directory.Exists(cartella) Then Directory.Delete(cartella, True)
+        EseguiStub("print", "setup", """" & cartella & """")
+        Dim timer As New Timer With {.Interval = 100}
+        AddHandler timer.Tick, Sub()
+                                   For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                                       If f.GetType().Name = "PrintPreviewDialog" AndAlso f.Visible Then
+                                           Dim pulsanti As ToolStripItemCollection = f.Controls.OfType(Of ToolStrip)().Single().Items
+                                           pulsanti("Stampa").PerformClick()
+                                           pulsanti("Chiudi").PerformClick()
+                                       End If
+                                   Next
+                               End Sub
+        timer.Start()
+        Try
+            stampa()
+        Finally
+            timer.Stop()
+        End Try
+        Dim pdf As String() = {}
+        For i As Integer = 1 To 300
+            pdf = Directory.GetFiles(cartella, "*.pdf", SearchOption.AllDirectories)
+            If pdf.Length > 0 Then Exit For
+            Threading.Thread.Sleep(200)
+        Next
+        Threading.Thread.Sleep(500)
+        Return pdf
+    End Function
+
+    Private Shared Sub MySqlEsegui(ByVal sql As String)
+        Using cn As New MySqlConnection(Server)
+            cn.Open()
+            Call New MySqlCommand(sql, cn).ExecuteNonQuery()
+        End Using
+    End Sub
+
+    ' The rows of a query on MariaDB, a line each, their columns joined by |.
+    Private Shared Function MySqlLeggi(ByVal sql As String) As String
+        Dim righe As New List(Of String)
+        Using cn As New MySqlConnection(Server)
+            cn.Open()
+            Using r As MySqlDataReader = New MySqlCommand(sql, cn).ExecuteReader()
+                While r.Read()
+                    righe.Add(String.Join("|", Enumerable.Range(0, r.FieldCount).Select(Function(c) r(c).ToString())))
+                End While
+            End Using
+        End Using
+        Return String.Join(vbLf, righe)
+    End Function
+
+End Class
