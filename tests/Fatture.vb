@@ -238,6 +238,53 @@ Public Class Fatture
         Next
     End Sub
 
+    ' Lista Fatture: the list shows invoice 1 of March 2025 with its client, a click on it shows the invoice,
+    ' its preview is printed, and (Access only) Genera Fattura Elettronica writes its e-invoice record.
+    <Test>
+    Public Sub VisualFatturaElencaMostraStampaEGeneraLaFatturaElettronica()
+        ListaFatture(False)
+    End Sub
+
+    <Test>
+    Public Sub zVisualFatturaElencaMostraStampaEGeneraLaFatturaElettronica()
+        ListaFatture(True)
+    End Sub
+
+    Private Sub ListaFatture(ByVal remoto As Boolean)
+        Dim cartella As String = ""
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Dim anteprime As New List(Of String)
+        Dim timer As Timer = ChiudiAnteprime(anteprime, True)
+        Try
+            If remoto Then PassaAMySql(principale)
+            Scrivi(remoto, DatiSocietari & DueClienti & Tabelle & UnaFattura)
+            messaggi.Clear()
+            Premi(principale, "ToolStripMenuItem15")
+            Dim form As Form = Modulo(If(remoto, "zVisualFattura", "VisualFattura"))
+            Attendi(Function() form.Visible)
+            Dim lista As DataGridView = Casella(form, "DataGridView4")
+            Assert.AreEqual("2025|3|10|1|Verdi Anna", String.Join("|", lista.Rows(0).Cells.Cast(Of DataGridViewCell).Take(5).Select(Function(c) c.Value.ToString().Trim())))
+            lista.CurrentCell = lista.Rows(0).Cells(0)
+            Invoca(lista, "OnMouseClick", New MouseEventArgs(MouseButtons.Left, 1, 10, 30, 0))
+            Dim righe As DataGridView = Casella(form, "DataGridView1")
+            Assert.AreEqual("Montatura", righe.Rows(0).Cells(3).Value)
+            cartella = Stampante()
+            Clic(form, "Button7") ' ANTEPRIMA, then its Stampa
+            Assert.AreEqual(1, anteprime.Count)
+            If Not remoto Then
+                Clic(form, "Button2") ' Genera Fattura Elettronica (on the Access files only)
+                Assert.AreEqual({"Salvare il documento Fttura Elettronica N°:1, Anno:2025?", "La Fattura è stata Generata in formato Elettronico."}, messaggi.ToArray())
+                Assert.AreEqual("1", Sqlite("Database.mdb", "SELECT count(*) FROM DocFtPAPR12 WHERE Numero=1 AND Anno=2025"))
+            End If
+            Assert.AreEqual(0, messaggi.Count - If(remoto, 0, 2), String.Join(" / ", messaggi))
+        Finally
+            timer.Stop()
+            Esci(principale)
+        End Try
+        Assert.AreEqual(1, Pdf(cartella, 1))
+    End Sub
+
     ' The shop's header (the company data) that the invoice forms ask for before they open.
     Private Const DatiSocietari As String = "INSERT INTO DatiFatture (ID,Nome,Via,N,CAP,Citta,Stato,Piva,CF,Reg,Logo) VALUES (0,'Ottica Prova','Via Dante','3','20100','Milano','Italia','01234567890','01234567890','','');"
 
@@ -302,14 +349,15 @@ Public Class Fatture
         Return file.Count(Function(f) Text.Encoding.ASCII.GetString(IO.File.ReadAllBytes(f), 0, 4) = "%PDF")
     End Function
 
-    ' A timer that closes each print preview the program shows (its Chiudi button), recording the
-    ' pages it rendered.
-    Private Shared Function ChiudiAnteprime(ByVal anteprime As List(Of String)) As Timer
+    ' A timer that closes each print preview the program shows (its Chiudi button), recording it;
+    ' stampa, it presses the preview's Stampa first.
+    Private Shared Function ChiudiAnteprime(ByVal anteprime As List(Of String), Optional ByVal stampa As Boolean = False) As Timer
         Dim timer As New Timer With {.Interval = 100}
         AddHandler timer.Tick, Sub()
                                    For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
                                        If f.GetType().Name = "PrintPreviewDialog" AndAlso f.Visible Then
                                            anteprime.Add(f.Text)
+                                           If stampa Then f.Controls.OfType(Of ToolStrip)().Single().Items("Stampa").PerformClick()
                                            f.Controls.OfType(Of ToolStrip)().Single().Items("Chiudi").PerformClick()
                                        End If
                                    Next

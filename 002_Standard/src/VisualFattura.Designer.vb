@@ -22,6 +22,7 @@ Partial Class VisualFattura
     'Non modificarla nell'editor del codice.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(VisualFattura))
         Me.TextBox24 = New System.Windows.Forms.TextBox
         Me.SortingDirection = New System.Windows.Forms.TextBox
         Me.Label34 = New System.Windows.Forms.Label
@@ -880,6 +881,7 @@ Partial Class VisualFattura
         Me.TextBox172.Name = "TextBox172"
         Me.TextBox172.Size = New System.Drawing.Size(140, 20)
         Me.TextBox172.TabIndex = 900
+        Me.TextBox172.Visible = False
         '
         'CheckBox2
         '
@@ -888,43 +890,49 @@ Partial Class VisualFattura
         Me.CheckBox2.Name = "CheckBox2"
         Me.CheckBox2.TabIndex = 901
         Me.CheckBox2.Text = "CheckBox2"
+        Me.CheckBox2.Visible = False
         Me.CheckBox2.UseVisualStyleBackColor = True
         '
         'CheckBox4
         '
         Me.CheckBox4.AutoSize = True
-        Me.CheckBox4.Location = New System.Drawing.Point(312, 753)
+        Me.CheckBox4.Location = New System.Drawing.Point(340, 444)
         Me.CheckBox4.Name = "CheckBox4"
         Me.CheckBox4.TabIndex = 902
-        Me.CheckBox4.Text = "CheckBox4"
+        Me.CheckBox4.Text = "IVA per cassa"
+        Me.CheckBox4.Size = New System.Drawing.Size(100, 17)
         Me.CheckBox4.UseVisualStyleBackColor = True
         '
         'CheckBox5
         '
         Me.CheckBox5.AutoSize = True
-        Me.CheckBox5.Location = New System.Drawing.Point(462, 753)
+        Me.CheckBox5.Location = New System.Drawing.Point(450, 444)
         Me.CheckBox5.Name = "CheckBox5"
         Me.CheckBox5.TabIndex = 903
-        Me.CheckBox5.Text = "CheckBox5"
+        Me.CheckBox5.Text = "Marchio CE"
+        Me.CheckBox5.Size = New System.Drawing.Size(85, 17)
         Me.CheckBox5.UseVisualStyleBackColor = True
         '
         'Button2
         '
-        Me.Button2.Location = New System.Drawing.Point(612, 753)
+        Me.Button2.Location = New System.Drawing.Point(560, 441)
         Me.Button2.Name = "Button2"
-        Me.Button2.Size = New System.Drawing.Size(140, 23)
+        Me.Button2.Size = New System.Drawing.Size(180, 23)
         Me.Button2.TabIndex = 904
-        Me.Button2.Text = "Button2"
+        Me.Button2.Text = "Genera Fattura Elettronica"
         Me.Button2.UseVisualStyleBackColor = True
         '
         'PictureBox7
         '
         Me.PictureBox7.Location = New System.Drawing.Point(762, 753)
+        Me.PictureBox7.Image = CType(resources.GetObject("PictureBox7.Image"), System.Drawing.Image)
         Me.PictureBox7.Name = "PictureBox7"
         Me.PictureBox7.Size = New System.Drawing.Size(32, 32)
         Me.PictureBox7.TabIndex = 905
+        Me.PictureBox7.Visible = False
         Me.PictureBox7.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.ClientSize = New System.Drawing.Size(1000, 750)
         Me.AutoScroll = True
         Me.BackColor = System.Drawing.SystemColors.GradientInactiveCaption
         Me.Controls.Add(Me.CheckBox2)
