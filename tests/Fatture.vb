@@ -285,6 +285,130 @@ Public Class Fatture
         Assert.AreEqual(1, Pdf(cartella, 1))
     End Sub
 
+    ' Modifica Fattura Ricevuta: received invoice 1 of March 2025 picked, a row added, the payment changed,
+    ' the preview looked at, then MODIFICA.
+    <Test>
+    Public Sub ModFatturaRModificaRigheEPagamento()
+        ModificaFatturaRicevuta(False)
+    End Sub
+
+    <Test>
+    Public Sub zModFatturaRModificaRigheEPagamento()
+        ModificaFatturaRicevuta(True)
+    End Sub
+
+    Private Sub ModificaFatturaRicevuta(ByVal remoto As Boolean)
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Dim anteprime As New List(Of String)
+        Dim timer As Timer = ChiudiAnteprime(anteprime)
+        Try
+            If remoto Then PassaAMySql(principale)
+            Scrivi(remoto, DatiSocietari & DueFornitori & Tabelle & UnaFatturaRicevuta)
+            messaggi.Clear()
+            Premi(principale, "ToolStripMenuItem13")
+            Dim form As Form = Modulo(If(remoto, "zModFatturaR", "ModFatturaR"))
+            Attendi(Function() form.Visible)
+            Scegli(form, "ComboBox1", "2025")
+            Scegli(form, "ComboBox9", "3")
+            Scegli(form, "ComboBox7", "1")
+            Dim righe As DataGridView = Casella(form, "DataGridView1")
+            Assert.AreEqual(1, righe.RowCount)
+            Assert.AreEqual("Lenti Srl", Casella(form, "TextBox20").Text)
+            Riga(form, "1", "Astuccio", "10", "22", "0")
+            Scegli(form, "ComboBox4", "Bonifico")
+            Clic(form, "Button7") ' ANTEPRIMA
+            Clic(form, "Button6") ' MODIFICA
+            Assert.Contains("Fattura modificata", messaggi)
+            Assert.AreEqual(1, anteprime.Count)
+        Finally
+            timer.Stop()
+            Esci(principale)
+        End Try
+        Assert.AreEqual("1|10|3|2025|Bonifico", Leggi(remoto, "SELECT Numero,Giorno,Mese,Anno,Pagamento FROM FattureR"))
+        Assert.AreEqual("Lenti|5|40" & vbLf & "Astuccio|1|10", Leggi(remoto, "SELECT Descrizione,Quantità,PrezzoUni FROM ContenutoFatturaR ORDER BY ID"))
+    End Sub
+
+    ' Cancella Fattura Ricevuta: received invoice 1 of March 2025 picked, its supplier and rows shown, then
+    ' ELIMINA, answered Yes: the invoice and its rows are gone.
+    <Test>
+    Public Sub DelFatturaREliminaLaFattura()
+        CancellaFatturaRicevuta(False)
+    End Sub
+
+    <Test>
+    Public Sub zDelFatturaREliminaLaFattura()
+        CancellaFatturaRicevuta(True)
+    End Sub
+
+    Private Sub CancellaFatturaRicevuta(ByVal remoto As Boolean)
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Try
+            If remoto Then PassaAMySql(principale)
+            Scrivi(remoto, DatiSocietari & DueFornitori & Tabelle & UnaFatturaRicevuta)
+            messaggi.Clear()
+            Premi(principale, "ToolStripMenuItem14")
+            Dim form As Form = Modulo(If(remoto, "zDelFatturaR", "DelFatturaR"))
+            Attendi(Function() form.Visible)
+            Scegli(form, "ComboBox1", "2025")
+            Scegli(form, "ComboBox9", "3")
+            Scegli(form, "ComboBox7", "1")
+            Dim righe As DataGridView = Casella(form, "DataGridView1")
+            Assert.AreEqual("Lenti|5", righe.Rows(0).Cells(3).Value & "|" & righe.Rows(0).Cells(1).Value)
+            Assert.AreEqual("Lenti Srl", Casella(form, "TextBox20").Text)
+            Clic(form, "Button6") ' ELIMINA
+            StringAssert.StartsWith("Eliminare", messaggi(0))
+        Finally
+            Esci(principale)
+        End Try
+        For Each tabella As String In {"FattureR", "ContenutoFatturaR"}
+            Assert.AreEqual("0", Leggi(remoto, "SELECT count(*) FROM " & tabella), tabella)
+        Next
+    End Sub
+
+    ' Lista Fatture Ricevute: the list shows received invoice 1 of March 2025 with its supplier, a click on it
+    ' shows the invoice, and its preview is printed.
+    <Test>
+    Public Sub VisualFatturaRElencaMostraEStampa()
+        ListaFattureRicevute(False)
+    End Sub
+
+    <Test>
+    Public Sub zVisualFatturaRElencaMostraEStampa()
+        ListaFattureRicevute(True)
+    End Sub
+
+    Private Sub ListaFattureRicevute(ByVal remoto As Boolean)
+        Dim cartella As String = ""
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Dim anteprime As New List(Of String)
+        Dim timer As Timer = ChiudiAnteprime(anteprime, True)
+        Try
+            If remoto Then PassaAMySql(principale)
+            Scrivi(remoto, DatiSocietari & DueFornitori & Tabelle & UnaFatturaRicevuta)
+            messaggi.Clear()
+            Premi(principale, "ToolStripMenuItem16")
+            Dim form As Form = Modulo(If(remoto, "zVisualFatturaR", "VisualFatturaR"))
+            Attendi(Function() form.Visible)
+            Dim lista As DataGridView = Casella(form, "DataGridView4")
+            Assert.AreEqual("2025|3|10|77", String.Join("|", lista.Rows(0).Cells.Cast(Of DataGridViewCell).Take(4).Select(Function(c) c.Value.ToString().Trim())))
+            StringAssert.Contains("Lenti Srl", lista.Rows(0).Cells(5).Value.ToString())
+            lista.CurrentCell = lista.Rows(0).Cells(0)
+            Invoca(lista, "OnMouseClick", New MouseEventArgs(MouseButtons.Left, 1, 10, 30, 0))
+            Assert.AreEqual("Lenti", CType(Casella(form, "DataGridView1"), DataGridView).Rows(0).Cells(3).Value)
+            cartella = Stampante()
+            Clic(form, "Button7") ' ANTEPRIMA, then its Stampa
+            Assert.AreEqual(1, anteprime.Count)
+            Assert.AreEqual(0, messaggi.Count, String.Join(" / ", messaggi))
+        Finally
+            timer.Stop()
+            Esci(principale)
+        End Try
+        Assert.AreEqual(1, Pdf(cartella, 1))
+    End Sub
+
     ' The shop's header (the company data) that the invoice forms ask for before they open.
     Private Const DatiSocietari As String = "INSERT INTO DatiFatture (ID,Nome,Via,N,CAP,Citta,Stato,Piva,CF,Reg,Logo) VALUES (0,'Ottica Prova','Via Dante','3','20100','Milano','Italia','01234567890','01234567890','','');"
 
@@ -298,6 +422,15 @@ Public Class Fatture
         "INSERT INTO ClienteFattura (Fattura,RagSociale,Cognome,Nome,Via,N,CAP,Città,Piva,CF,Stato,Provincia,Intestazione) VALUES (1,'','Verdi','Anna','','','','','','VRDNNA','','','CN');" &
         "INSERT INTO ContenutoFattura (Fattura,Descrizione,Un,Quantità,PrezzoUni,AliquotaIVA,Sconto,CODICE,Prez3) VALUES (1,'Montatura','pz',2,100,0.22,0,'',100);" &
         "INSERT INTO Table01 (CampoA1,CampoA2) VALUES ('1','');"
+
+    Private Const DueFornitori As String = "INSERT INTO Fornitori (RagioneSociale,Cognome,Nome,Piva) VALUES ('Lenti Srl','','','01111111111'),('Montature Spa','','','02222222222');"
+
+    ' Received invoice 1 of 10 March 2025 from the first supplier, one row, as its forms write it.
+    Private Const UnaFatturaRicevuta As String = "INSERT INTO FattureR (Numero,Giorno,Mese,Anno,Pagamento,ST,SIN,SIM,ARTIVA,Numerazione,NumeroR,NumeroRBis) VALUES (1,10,3,2025,'Contanti','0,00','0,00','0,00','','',1,'77');" &
+        "INSERT INTO IntestazioneFatturaR (Fattura,Nome,Via,N,CAP,Citta,Stato,Piva,CF,Reg,Logo) VALUES (1,'Ottica Prova','Via Dante','3','20100','Milano','Italia','01234567890','01234567890','','');" &
+        "INSERT INTO IvaFattureR (IDFattura,IVA1,IVA2,IVA3,IVA4) VALUES (1,0,4,10,22);" &
+        "INSERT INTO ClienteFatturaR (Fattura,RagSociale,Cognome,Nome,Via,N,CAP,Città,Piva,CF,Stato,Provincia,Intestazione) VALUES (1,'Lenti Srl','','','','','','','01111111111','','','','R');" &
+        "INSERT INTO ContenutoFatturaR (Fattura,Descrizione,Un,Quantità,PrezzoUni,AliquotaIVA,Sconto,CODICE,Prez3) VALUES (1,'Lenti','pz',5,40,0.22,0,'',40);"
 
     ' An item of a list of the form picked by its text.
     Private Shared Sub Scegli(ByVal form As Form, ByVal lista As String, ByVal voce As String)

@@ -25,7 +25,7 @@ Partial Public Class DelFatturaR
         ' Swallowing every key stops free typing, so only list entries can be chosen.
         e.Handled = True
     End Sub
-    Private Sub ComboBox2_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub ComboBox2_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles ComboBox2.KeyPress
         e.Handled = True
     End Sub
     Private Sub ComboBox1_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs)
@@ -216,7 +216,7 @@ ErrorHandler:
         Dim prezzototale As Double = CDbl(TextBox12.Text) * 1 * TextBox10.Text
         If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And sconto <= prezzototale Then Button5.Enabled = True Else Button5.Enabled = False
     End Sub
-    Private Sub ComboBox2_SelectedIndexChanged(sender As Object, e As System.EventArgs)
+    Private Sub ComboBox2_SelectedIndexChanged(sender As Object, e As System.EventArgs) Handles ComboBox2.SelectedIndexChanged
         On Error Resume Next
         ' Here the discount is compared with the unit price alone, not with quantity × price.
         Dim sconto As Double = CDbl(TextBox14.Text)

@@ -93,9 +93,9 @@ FINE:
 
             ComboBox7.Enabled = True
 
-            riempinumeri()
-
             cancellafattura()
+
+            riempinumeri()
         End If
     End Sub
 

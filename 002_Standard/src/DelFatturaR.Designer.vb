@@ -733,31 +733,33 @@ Partial Class DelFatturaR
         'Label33
         '
         Me.Label33.AutoSize = True
-        Me.Label33.Location = New System.Drawing.Point(12, 624)
+        Me.Label33.Location = New System.Drawing.Point(266, 440)
         Me.Label33.Name = "Label33"
         Me.Label33.TabIndex = 900
-        Me.Label33.Text = "Label33"
+        Me.Label33.Text = "Serie"
+        Me.Label33.Size = New System.Drawing.Size(33, 13)
         '
         'Label34
         '
         Me.Label34.AutoSize = True
-        Me.Label34.Location = New System.Drawing.Point(162, 624)
+        Me.Label34.Location = New System.Drawing.Point(497, 14)
         Me.Label34.Name = "Label34"
         Me.Label34.TabIndex = 901
-        Me.Label34.Text = "Label34"
+        Me.Label34.Text = "N° fornit. :"
+        Me.Label34.Size = New System.Drawing.Size(60, 13)
         '
         'TextBox24
         '
-        Me.TextBox24.Location = New System.Drawing.Point(312, 624)
+        Me.TextBox24.Location = New System.Drawing.Point(560, 11)
         Me.TextBox24.Name = "TextBox24"
-        Me.TextBox24.Size = New System.Drawing.Size(140, 20)
+        Me.TextBox24.Size = New System.Drawing.Size(60, 20)
         Me.TextBox24.TabIndex = 902
         '
         'ComboBox10
         '
-        Me.ComboBox10.Location = New System.Drawing.Point(462, 624)
+        Me.ComboBox10.Location = New System.Drawing.Point(300, 437)
         Me.ComboBox10.Name = "ComboBox10"
-        Me.ComboBox10.Size = New System.Drawing.Size(140, 21)
+        Me.ComboBox10.Size = New System.Drawing.Size(40, 21)
         Me.ComboBox10.TabIndex = 903
         '
         'PictureBox4
@@ -766,8 +768,10 @@ Partial Class DelFatturaR
         Me.PictureBox4.Name = "PictureBox4"
         Me.PictureBox4.Size = New System.Drawing.Size(32, 32)
         Me.PictureBox4.TabIndex = 904
+        Me.PictureBox4.Visible = False
         Me.PictureBox4.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.ClientSize = New System.Drawing.Size(990, 620)
         Me.AutoScroll = True
         Me.Controls.Add(Me.PictureBox4)
         Me.Controls.Add(Me.TextBox24)

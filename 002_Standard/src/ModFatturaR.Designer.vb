@@ -744,40 +744,43 @@ Partial Class ModFatturaR
         'Label33
         '
         Me.Label33.AutoSize = True
-        Me.Label33.Location = New System.Drawing.Point(12, 626)
+        Me.Label33.Location = New System.Drawing.Point(480, 440)
         Me.Label33.Name = "Label33"
         Me.Label33.TabIndex = 900
-        Me.Label33.Text = "Label33"
+        Me.Label33.Text = "Serie"
+        Me.Label33.Size = New System.Drawing.Size(33, 13)
         '
         'Label34
         '
         Me.Label34.AutoSize = True
-        Me.Label34.Location = New System.Drawing.Point(162, 626)
+        Me.Label34.Location = New System.Drawing.Point(266, 440)
         Me.Label34.Name = "Label34"
         Me.Label34.TabIndex = 901
-        Me.Label34.Text = "Label34"
+        Me.Label34.Text = "N° fattura fornitore :"
+        Me.Label34.Size = New System.Drawing.Size(115, 13)
         '
         'TextBox24
         '
-        Me.TextBox24.Location = New System.Drawing.Point(312, 626)
+        Me.TextBox24.Location = New System.Drawing.Point(385, 437)
         Me.TextBox24.Name = "TextBox24"
-        Me.TextBox24.Size = New System.Drawing.Size(140, 20)
+        Me.TextBox24.Size = New System.Drawing.Size(90, 20)
         Me.TextBox24.TabIndex = 902
         '
         'ComboBox10
         '
-        Me.ComboBox10.Location = New System.Drawing.Point(462, 626)
+        Me.ComboBox10.Location = New System.Drawing.Point(515, 437)
         Me.ComboBox10.Name = "ComboBox10"
-        Me.ComboBox10.Size = New System.Drawing.Size(140, 21)
+        Me.ComboBox10.Size = New System.Drawing.Size(40, 21)
         Me.ComboBox10.TabIndex = 903
         '
         'DateTimePicker1
         '
-        Me.DateTimePicker1.Location = New System.Drawing.Point(612, 626)
+        Me.DateTimePicker1.Location = New System.Drawing.Point(565, 437)
         Me.DateTimePicker1.Name = "DateTimePicker1"
         Me.DateTimePicker1.Size = New System.Drawing.Size(140, 20)
         Me.DateTimePicker1.TabIndex = 904
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.ClientSize = New System.Drawing.Size(990, 632)
         Me.AutoScroll = True
         Me.Controls.Add(Me.DateTimePicker1)
         Me.Controls.Add(Me.TextBox24)

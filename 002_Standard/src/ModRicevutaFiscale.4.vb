@@ -25,7 +25,7 @@ Partial Public Class ModRicevutaFiscale
         e.Handled = True
     End Sub
 
-    Private Sub ComboBox2_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub ComboBox2_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles ComboBox2.KeyPress
         e.Handled = True
     End Sub
 
@@ -377,7 +377,7 @@ err_riempiPagamento:
 
     End Sub
 
-    Private Sub ComboBox2_SelectedIndexChanged(sender As Object, e As System.EventArgs)
+    Private Sub ComboBox2_SelectedIndexChanged(sender As Object, e As System.EventArgs) Handles ComboBox2.SelectedIndexChanged
 
         On Error Resume Next
 

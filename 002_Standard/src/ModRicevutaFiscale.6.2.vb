@@ -11,14 +11,14 @@ Partial Public Class ModRicevutaFiscale
     ''' <summary>
     ''' Only gives a hint when the grid is empty. Clicks on existing rows do nothing here.
     ''' </summary>
-    Private Sub DataGridView1_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub DataGridView1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataGridView1.Click
 
         If DataGridView1.RowCount = 0 Then
             MsgBox("Per inserire una riga usare gli appositi campi in basso e poi premere il tasto ""inserisci riga"".", MsgBoxStyle.Information)
         End If
 
     End Sub
-    Private Sub Button15_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button15_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button15.Click
         Dim Messaggio As String = ""
         Messaggio = "Il Campo può assumere i seguenti valori:" & vbCrLf & vbCrLf
         Messaggio = Messaggio & "TK = Ticket (Quota fissa e/o Differenza con il prezzo di riferimento.Franchigia.Pronto Soccorso e accesso diretto)" & vbCrLf & vbCrLf
@@ -40,7 +40,7 @@ Partial Public Class ModRicevutaFiscale
     ''' Strips any of the twelve " (XX) " tags before appending the chosen one, so a description
     ''' carries at most one code. The two-space entry only strips, and empty text changes nothing.
     ''' </summary>
-    Private Sub Button14_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button14_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button14.Click
 
         If ComboBox10.Text <> "" Then
             TextBox11.Text = TextBox11.Text.Replace(" (AA) ", "").Replace(" (SV) ", "").Replace(" (SR) ", "")
@@ -54,7 +54,7 @@ Partial Public Class ModRicevutaFiscale
 
     End Sub
 
-    Private Sub ModRicevutaFiscale_Shown(sender As Object, e As EventArgs)
+    Private Sub ModRicevutaFiscale_Shown(sender As Object, e As EventArgs) Handles Me.Shown
         RiempiTipoDiSpesa()
     End Sub
 

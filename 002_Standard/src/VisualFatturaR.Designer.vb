@@ -861,6 +861,7 @@ Partial Class VisualFatturaR
         Me.PrintPreviewDialog1.Visible = False
         Me.PrintDialog1.UseEXDialog = True
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.ClientSize = New System.Drawing.Size(1000, 750)
         Me.AutoScroll = True
         Me.BackColor = System.Drawing.SystemColors.GradientInactiveCaption
         Me.Controls.Add(Me.TextBox24)

@@ -96,10 +96,9 @@ ERR1:
         If ComboBox7.Enabled Then cancellafattura()
         If ComboBox9.Text <> "Selezionare" Then
             ComboBox7.Enabled = True
-            ' riempinumeri may select index 0 and load that invoice before the following
-            ' cancellafattura runs.
-            riempinumeri()
+            ' Cleared first: riempinumeri may select index 0 and load that invoice.
             cancellafattura()
+            riempinumeri()
         End If
     End Sub
 

@@ -733,23 +733,24 @@ Partial Class zDelFatturaR
         'Label33
         '
         Me.Label33.AutoSize = True
-        Me.Label33.Location = New System.Drawing.Point(12, 624)
+        Me.Label33.Location = New System.Drawing.Point(266, 440)
         Me.Label33.Name = "Label33"
         Me.Label33.TabIndex = 900
-        Me.Label33.Text = "Label33"
+        Me.Label33.Text = "Serie"
+        Me.Label33.Size = New System.Drawing.Size(33, 13)
         '
         'TextBox24
         '
-        Me.TextBox24.Location = New System.Drawing.Point(162, 624)
+        Me.TextBox24.Location = New System.Drawing.Point(560, 11)
         Me.TextBox24.Name = "TextBox24"
-        Me.TextBox24.Size = New System.Drawing.Size(140, 20)
+        Me.TextBox24.Size = New System.Drawing.Size(60, 20)
         Me.TextBox24.TabIndex = 901
         '
         'ComboBox10
         '
-        Me.ComboBox10.Location = New System.Drawing.Point(312, 624)
+        Me.ComboBox10.Location = New System.Drawing.Point(300, 437)
         Me.ComboBox10.Name = "ComboBox10"
-        Me.ComboBox10.Size = New System.Drawing.Size(140, 21)
+        Me.ComboBox10.Size = New System.Drawing.Size(40, 21)
         Me.ComboBox10.TabIndex = 902
         '
         'PictureBox5
@@ -768,6 +769,7 @@ Partial Class zDelFatturaR
         Me.PictureBox6.TabIndex = 904
         Me.PictureBox6.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.ClientSize = New System.Drawing.Size(990, 620)
         Me.AutoScroll = True
         Me.Controls.Add(Me.PictureBox6)
         Me.Controls.Add(Me.PictureBox5)

@@ -746,28 +746,29 @@ Partial Class zModFatturaR
         'Label33
         '
         Me.Label33.AutoSize = True
-        Me.Label33.Location = New System.Drawing.Point(12, 626)
+        Me.Label33.Location = New System.Drawing.Point(480, 440)
         Me.Label33.Name = "Label33"
         Me.Label33.TabIndex = 900
-        Me.Label33.Text = "Label33"
+        Me.Label33.Text = "Serie"
+        Me.Label33.Size = New System.Drawing.Size(33, 13)
         '
         'TextBox24
         '
-        Me.TextBox24.Location = New System.Drawing.Point(162, 626)
+        Me.TextBox24.Location = New System.Drawing.Point(266, 437)
         Me.TextBox24.Name = "TextBox24"
-        Me.TextBox24.Size = New System.Drawing.Size(140, 20)
+        Me.TextBox24.Size = New System.Drawing.Size(90, 20)
         Me.TextBox24.TabIndex = 901
         '
         'ComboBox10
         '
-        Me.ComboBox10.Location = New System.Drawing.Point(312, 626)
+        Me.ComboBox10.Location = New System.Drawing.Point(515, 437)
         Me.ComboBox10.Name = "ComboBox10"
-        Me.ComboBox10.Size = New System.Drawing.Size(140, 21)
+        Me.ComboBox10.Size = New System.Drawing.Size(40, 21)
         Me.ComboBox10.TabIndex = 902
         '
         'DateTimePicker1
         '
-        Me.DateTimePicker1.Location = New System.Drawing.Point(462, 626)
+        Me.DateTimePicker1.Location = New System.Drawing.Point(565, 437)
         Me.DateTimePicker1.Name = "DateTimePicker1"
         Me.DateTimePicker1.Size = New System.Drawing.Size(140, 20)
         Me.DateTimePicker1.TabIndex = 903
@@ -778,6 +779,7 @@ Partial Class zModFatturaR
         Me.PictureBox4.Name = "PictureBox4"
         Me.PictureBox4.Size = New System.Drawing.Size(32, 32)
         Me.PictureBox4.TabIndex = 904
+        Me.PictureBox4.Visible = False
         Me.PictureBox4.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         '
         'PictureBox5
@@ -786,6 +788,7 @@ Partial Class zModFatturaR
         Me.PictureBox5.Name = "PictureBox5"
         Me.PictureBox5.Size = New System.Drawing.Size(32, 32)
         Me.PictureBox5.TabIndex = 905
+        Me.PictureBox5.Visible = False
         Me.PictureBox5.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         '
         'PictureBox6
@@ -794,8 +797,10 @@ Partial Class zModFatturaR
         Me.PictureBox6.Name = "PictureBox6"
         Me.PictureBox6.Size = New System.Drawing.Size(32, 32)
         Me.PictureBox6.TabIndex = 906
+        Me.PictureBox6.Visible = False
         Me.PictureBox6.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.ClientSize = New System.Drawing.Size(990, 632)
         Me.AutoScroll = True
         Me.Controls.Add(Me.PictureBox6)
         Me.Controls.Add(Me.PictureBox5)
