@@ -27,6 +27,7 @@ Public Class Fatture
         Finally
             Esci(principale)
         End Try
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
     End Sub
 
     <Test>
@@ -48,6 +49,7 @@ Public Class Fatture
         Finally
             Esci(principale)
         End Try
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
     End Sub
 
     ' Emetti Fattura: a client picked, rows added (Ricava IVA, Calcola %), one modified, the rows of a
@@ -99,6 +101,7 @@ Public Class Fatture
             timer.Stop()
             Esci(principale)
         End Try
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
         Assert.AreEqual("1|Contanti", Leggi(remoto, "SELECT Numero,Pagamento FROM Fatture"))
         Assert.AreEqual("Verdi|Anna", Leggi(remoto, "SELECT Cognome,Nome FROM ClienteFattura"))
         Assert.AreEqual("Montatura|3|100|0.22" & vbLf & "Lente|1|50|0.22", Leggi(remoto, "SELECT Descrizione,Quantità,PrezzoUni,AliquotaIVA FROM ContenutoFattura ORDER BY ID"))
@@ -143,6 +146,7 @@ Public Class Fatture
             timer.Stop()
             Esci(principale)
         End Try
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
         Assert.AreEqual("7", Leggi(remoto, "SELECT Numero FROM Fatture"))
         Assert.AreEqual(If(remoto, "Occhiali", "Occhiali (AD) ") & "|100|4" & vbLf & "IVA a Vs. carico ex art.17-ter,DPR n.633/72|0|0", Leggi(remoto, "SELECT Descrizione,PrezzoUni,CAST(ROUND(AliquotaIVA*100) AS INTEGER) FROM ContenutoFattura ORDER BY ID"))
     End Sub
@@ -191,6 +195,7 @@ Public Class Fatture
             timer.Stop()
             Esci(principale)
         End Try
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
         Assert.AreEqual("1|10|3|2025|Bonifico", Leggi(remoto, "SELECT Numero,Giorno,Mese,Anno,Pagamento FROM Fatture"))
         Assert.AreEqual("Montatura|3|100" & vbLf & "Astuccio|1|10", Leggi(remoto, "SELECT Descrizione,Quantità,PrezzoUni FROM ContenutoFattura ORDER BY ID"))
     End Sub
@@ -233,6 +238,7 @@ Public Class Fatture
             timer.Stop()
             Esci(principale)
         End Try
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
         For Each tabella As String In {"Fatture", "ContenutoFattura", "Table01"}
             Assert.AreEqual("0", Leggi(remoto, "SELECT count(*) FROM " & tabella), tabella)
         Next
@@ -282,6 +288,7 @@ Public Class Fatture
             timer.Stop()
             Esci(principale)
         End Try
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
         Assert.AreEqual(1, Pdf(cartella, 1))
     End Sub
 
@@ -325,6 +332,7 @@ Public Class Fatture
             timer.Stop()
             Esci(principale)
         End Try
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
         Assert.AreEqual("1|10|3|2025|Bonifico", Leggi(remoto, "SELECT Numero,Giorno,Mese,Anno,Pagamento FROM FattureR"))
         Assert.AreEqual("Lenti|5|40" & vbLf & "Astuccio|1|10", Leggi(remoto, "SELECT Descrizione,Quantità,PrezzoUni FROM ContenutoFatturaR ORDER BY ID"))
     End Sub
@@ -362,6 +370,7 @@ Public Class Fatture
         Finally
             Esci(principale)
         End Try
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
         For Each tabella As String In {"FattureR", "ContenutoFatturaR"}
             Assert.AreEqual("0", Leggi(remoto, "SELECT count(*) FROM " & tabella), tabella)
         Next
@@ -406,7 +415,53 @@ Public Class Fatture
             timer.Stop()
             Esci(principale)
         End Try
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
         Assert.AreEqual(1, Pdf(cartella, 1))
+    End Sub
+
+    ' Emetti Ricevuta Fiscale: a client picked, a row added with Ricava IVA and one tagged with the Sistema TS
+    ' expense type, the preview looked at, then EMETTI and its two copies printed.
+    <Test>
+    Public Sub InsRicevutaFiscaleEmetteEStampa()
+        EmettiRicevuta(False)
+    End Sub
+
+    <Test>
+    Public Sub zInsRicevutaFiscaleEmetteEStampa()
+        EmettiRicevuta(True)
+    End Sub
+
+    Private Sub EmettiRicevuta(ByVal remoto As Boolean)
+        Dim cartella As String = ""
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Dim anteprime As New List(Of String)
+        Dim timer As Timer = ChiudiAnteprime(anteprime)
+        Try
+            If remoto Then PassaAMySql(principale)
+            Scrivi(remoto, DatiSocietari & DueClienti & Tabelle)
+            messaggi.Clear()
+            Premi(principale, "ToolStripMenuItem18")
+            Dim form As Form = Modulo(If(remoto, "zInsRicevutaFiscale", "InsRicevutaFiscale"))
+            Attendi(Function() form.Visible)
+            CType(Casella(form, "ComboBox1"), ComboBox).SelectedIndex = 1
+            Riga(form, "1", "Montatura", "122", "22", "0", "Button4") ' Ricava IVA: 122 lordo = 100 netto
+            Riga(form, "2", "Lenti", "50", "4", "0")
+            CType(Casella(form, "ComboBox4"), ComboBox).SelectedIndex = 0
+            Clic(form, "Button7") ' ANTEPRIMA
+            cartella = Stampante()
+            Clic(form, "Button6") ' EMETTI
+            Assert.Contains("Si desidera stampare 2 copie della Rivevuta Fiscale appena emessa?", messaggi)
+            Assert.AreEqual(1, anteprime.Count)
+        Finally
+            timer.Stop()
+            Esci(principale)
+        End Try
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+        Assert.AreEqual("1|Contanti", Leggi(remoto, "SELECT Numero,Pagamento FROM RicevuteFiscali"))
+        Assert.AreEqual("Verdi|Anna", Leggi(remoto, "SELECT Cognome,Nome FROM ClienteRicevutaFiscale"))
+        Assert.AreEqual("Montatura|1|100" & vbLf & "Lenti|2|50", Leggi(remoto, "SELECT Descrizione,Quantità,PrezzoUni FROM ContenutoRicevutaFiscale ORDER BY ID"))
+        Assert.AreEqual(2, Pdf(cartella, 2))
     End Sub
 
     ' The shop's header (the company data) that the invoice forms ask for before they open.

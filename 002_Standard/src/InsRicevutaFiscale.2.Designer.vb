@@ -136,29 +136,29 @@ Partial Class InsRicevutaFiscale
         CType(Me.DataGridView1, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.PictureBox2, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.Button2.BackColor = System.Drawing.Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer))
-        Me.Button2.Location = New System.Drawing.Point(751, 468)
+        Me.Button2.Location = New System.Drawing.Point(872, 550)
         Me.Button2.Name = "Button2"
-        Me.Button2.Size = New System.Drawing.Size(86, 21)
+        Me.Button2.Size = New System.Drawing.Size(96, 30)
         Me.Button2.TabIndex = 573
-        Me.Button2.Text = "Modifica riga"
+        Me.Button2.Text = "IMMEDIATA"
         Me.Button2.UseVisualStyleBackColor = False
-        Me.Button2.Visible = False
-        Me.TextBox1.Location = New System.Drawing.Point(537, 9)
+        Me.TextBox1.Location = New System.Drawing.Point(430, 8)
         Me.TextBox1.Name = "TextBox1"
-        Me.TextBox1.Size = New System.Drawing.Size(30, 20)
+        Me.TextBox1.Size = New System.Drawing.Size(45, 20)
         Me.TextBox1.TabIndex = 572
         Me.Label32.AutoSize = True
-        Me.Label32.Location = New System.Drawing.Point(493, 11)
+        Me.Label32.Location = New System.Drawing.Point(548, 11)
         Me.Label32.Name = "Label32"
-        Me.Label32.Size = New System.Drawing.Size(38, 13)
+        Me.Label32.Size = New System.Drawing.Size(36, 13)
         Me.Label32.TabIndex = 571
-        Me.Label32.Text = "Giorno"
+        Me.Label32.Text = "Data :"
         Me.CheckBox2.AutoSize = True
         Me.CheckBox2.Location = New System.Drawing.Point(168, 61)
         Me.CheckBox2.Name = "CheckBox2"
         Me.CheckBox2.Size = New System.Drawing.Size(94, 17)
         Me.CheckBox2.TabIndex = 570
         Me.CheckBox2.Text = "Da Anagrafica"
+        Me.CheckBox2.Visible = False
         Me.CheckBox2.UseVisualStyleBackColor = True
         Me.TextBox23.Location = New System.Drawing.Point(523, 404)
         Me.TextBox23.Name = "TextBox23"
@@ -355,6 +355,7 @@ Partial Class InsRicevutaFiscale
         Me.ComboBox9.Name = "ComboBox9"
         Me.ComboBox9.Size = New System.Drawing.Size(111, 21)
         Me.ComboBox9.TabIndex = 494
+        Me.ComboBox9.Visible = False
         Me.Label22.AutoSize = True
         Me.Label22.BackColor = System.Drawing.SystemColors.ControlDark
         Me.Label22.Location = New System.Drawing.Point(16, 477)
@@ -363,49 +364,50 @@ Partial Class InsRicevutaFiscale
         Me.Label22.TabIndex = 539
         Me.Label22.Text = "Unità : "
         Me.Label11.AutoSize = True
-        Me.Label11.Location = New System.Drawing.Point(1, 41)
+        Me.Label11.Location = New System.Drawing.Point(4, 41)
         Me.Label11.Name = "Label11"
-        Me.Label11.Size = New System.Drawing.Size(103, 13)
+        Me.Label11.Size = New System.Drawing.Size(150, 13)
         Me.Label11.TabIndex = 538
-        Me.Label11.Text = "Cliente Selezionato :"
-        Me.ComboBox8.Enabled = False
+        Me.Label11.Text = "Tipologia spesa Sistema TS :"
         Me.ComboBox8.FormattingEnabled = True
         Me.ComboBox8.Location = New System.Drawing.Point(4, 57)
         Me.ComboBox8.Name = "ComboBox8"
-        Me.ComboBox8.Size = New System.Drawing.Size(158, 21)
+        Me.ComboBox8.Size = New System.Drawing.Size(50, 21)
         Me.ComboBox8.TabIndex = 496
         Me.Label3.AutoSize = True
-        Me.Label3.Location = New System.Drawing.Point(330, 11)
+        Me.Label3.Location = New System.Drawing.Point(403, 11)
         Me.Label3.Name = "Label3"
-        Me.Label3.Size = New System.Drawing.Size(44, 13)
+        Me.Label3.Size = New System.Drawing.Size(25, 13)
         Me.Label3.TabIndex = 537
-        Me.Label3.Text = "Numero"
+        Me.Label3.Text = "N° :"
         Me.ComboBox7.FormattingEnabled = True
         Me.ComboBox7.Location = New System.Drawing.Point(380, 8)
         Me.ComboBox7.Name = "ComboBox7"
         Me.ComboBox7.Size = New System.Drawing.Size(107, 21)
         Me.ComboBox7.TabIndex = 495
+        Me.ComboBox7.Visible = False
         Me.Label2.AutoSize = True
         Me.Label2.Location = New System.Drawing.Point(176, 11)
         Me.Label2.Name = "Label2"
         Me.Label2.Size = New System.Drawing.Size(33, 13)
         Me.Label2.TabIndex = 536
         Me.Label2.Text = "Mese"
+        Me.Label2.Visible = False
         Me.ComboBox2.FormattingEnabled = True
         Me.ComboBox2.Location = New System.Drawing.Point(14, 493)
         Me.ComboBox2.Name = "ComboBox2"
         Me.ComboBox2.Size = New System.Drawing.Size(43, 21)
         Me.ComboBox2.TabIndex = 497
         Me.Label1.AutoSize = True
-        Me.Label1.Location = New System.Drawing.Point(11, 11)
+        Me.Label1.Location = New System.Drawing.Point(7, 11)
         Me.Label1.Name = "Label1"
-        Me.Label1.Size = New System.Drawing.Size(32, 13)
+        Me.Label1.Size = New System.Drawing.Size(45, 13)
         Me.Label1.TabIndex = 535
-        Me.Label1.Text = "Anno"
+        Me.Label1.Text = "Cliente :"
         Me.ComboBox1.FormattingEnabled = True
-        Me.ComboBox1.Location = New System.Drawing.Point(47, 8)
+        Me.ComboBox1.Location = New System.Drawing.Point(55, 8)
         Me.ComboBox1.Name = "ComboBox1"
-        Me.ComboBox1.Size = New System.Drawing.Size(107, 21)
+        Me.ComboBox1.Size = New System.Drawing.Size(205, 21)
         Me.ComboBox1.TabIndex = 493
         Me.Button1.BackColor = System.Drawing.SystemColors.Desktop
         Me.Button1.ForeColor = System.Drawing.Color.White
@@ -642,7 +644,7 @@ Partial Class InsRicevutaFiscale
         Me.Button6.Name = "Button6"
         Me.Button6.Size = New System.Drawing.Size(96, 36)
         Me.Button6.TabIndex = 511
-        Me.Button6.Text = "MODIFICA" & Global.Microsoft.VisualBasic.ChrW(13) & Global.Microsoft.VisualBasic.ChrW(10) & "RIC. FISCALE"
+        Me.Button6.Text = "EMETTI RICEVUTA"
         Me.Button6.UseVisualStyleBackColor = False
         Me.Button5.Enabled = False
         Me.Button5.Location = New System.Drawing.Point(751, 492)
@@ -744,56 +746,58 @@ Partial Class InsRicevutaFiscale
         '
         'TextBox2
         '
-        Me.TextBox2.Location = New System.Drawing.Point(12, 626)
+        Me.TextBox2.Location = New System.Drawing.Point(585, 8)
         Me.TextBox2.Name = "TextBox2"
-        Me.TextBox2.Size = New System.Drawing.Size(140, 20)
+        Me.TextBox2.Size = New System.Drawing.Size(80, 20)
         Me.TextBox2.TabIndex = 900
         '
         'Button9
         '
-        Me.Button9.Location = New System.Drawing.Point(162, 626)
+        Me.Button9.Location = New System.Drawing.Point(674, 524)
         Me.Button9.Name = "Button9"
-        Me.Button9.Size = New System.Drawing.Size(140, 23)
+        Me.Button9.Size = New System.Drawing.Size(71, 23)
         Me.Button9.TabIndex = 901
-        Me.Button9.Text = "Button9"
+        Me.Button9.Text = "Calcola %"
         Me.Button9.UseVisualStyleBackColor = True
         '
         'Button10
         '
-        Me.Button10.Location = New System.Drawing.Point(312, 626)
+        Me.Button10.Location = New System.Drawing.Point(751, 468)
         Me.Button10.Name = "Button10"
-        Me.Button10.Size = New System.Drawing.Size(140, 23)
+        Me.Button10.Size = New System.Drawing.Size(86, 21)
         Me.Button10.TabIndex = 902
-        Me.Button10.Text = "Button10"
+        Me.Button10.Text = "Modifica riga"
+        Me.Button10.Visible = False
         Me.Button10.UseVisualStyleBackColor = True
         '
         'Button11
         '
-        Me.Button11.Location = New System.Drawing.Point(462, 626)
+        Me.Button11.Location = New System.Drawing.Point(478, 7)
         Me.Button11.Name = "Button11"
-        Me.Button11.Size = New System.Drawing.Size(140, 23)
+        Me.Button11.Size = New System.Drawing.Size(62, 23)
         Me.Button11.TabIndex = 903
-        Me.Button11.Text = "Button11"
+        Me.Button11.Text = "Cambia N°"
         Me.Button11.UseVisualStyleBackColor = True
         '
         'Button14
         '
-        Me.Button14.Location = New System.Drawing.Point(612, 626)
+        Me.Button14.Location = New System.Drawing.Point(58, 56)
         Me.Button14.Name = "Button14"
-        Me.Button14.Size = New System.Drawing.Size(140, 23)
+        Me.Button14.Size = New System.Drawing.Size(160, 23)
         Me.Button14.TabIndex = 904
-        Me.Button14.Text = "Button14"
+        Me.Button14.Text = "Applica tipologia alla riga"
         Me.Button14.UseVisualStyleBackColor = True
         '
         'Button15
         '
-        Me.Button15.Location = New System.Drawing.Point(762, 626)
+        Me.Button15.Location = New System.Drawing.Point(222, 56)
         Me.Button15.Name = "Button15"
-        Me.Button15.Size = New System.Drawing.Size(140, 23)
+        Me.Button15.Size = New System.Drawing.Size(34, 23)
         Me.Button15.TabIndex = 905
-        Me.Button15.Text = "Button15"
+        Me.Button15.Text = "?"
         Me.Button15.UseVisualStyleBackColor = True
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.ClientSize = New System.Drawing.Size(990, 620)
         Me.AutoScroll = True
         Me.Controls.Add(Me.Button11)
         Me.Controls.Add(Me.Button15)

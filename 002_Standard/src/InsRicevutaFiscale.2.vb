@@ -16,7 +16,7 @@ Partial Public Class InsRicevutaFiscale
     Private NumPagParziale As Integer = 1
     Private RIGHEfatte As Integer
     Private RigaI As Integer
-    Private RigheAssegnatePerPagina As Integer
+    Private RigheAssegnatePerPagina As Integer = 20
 
 
     Private Sub riempidaticlienti()

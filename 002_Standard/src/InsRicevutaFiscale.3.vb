@@ -711,6 +711,7 @@ Partial Public Class InsRicevutaFiscale
             Next
             NumPagine = Int(1 + ((NumeroRighe) / (RigheAssegnatePerPagina) - 0.01))
             RIGHEfatte = 0
+            RigaI = 0
         Else
             ' Setting HasMorePages makes PrintDocument raise PrintPage again, and the next page
             ' picks up from ENDC and RigaI.

@@ -94,7 +94,7 @@ Err_Sub:
     Dim NumPagine As Integer
     Dim NumPagParziale As Integer = 1
     Dim RigaI As Integer
-    Dim RigheAssegnatePerPagina As Integer
+    Dim RigheAssegnatePerPagina As Integer = 20
     Private Sub Button7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button7.Click
         ' A MaxLength of 36 selects the PrintDocument2 layout, which counts one line per grid row
         ' with no wrapping.

@@ -609,6 +609,7 @@ Partial Public Class zInsRicevutaFiscale
             ' slots give Int(2.99) = 2 pages and 41 give Int(3.04) = 3. Zero slots give 0.
             NumPagine = Int(1 + ((NumeroRighe / (RigheAssegnatePerPagina)) - 0.01))
             RIGHEfatte = 0
+            RigaI = 0
         Else
             ' ENDC is left as it is so that the next page starts where this one stopped.
             e.HasMorePages = True
