@@ -464,6 +464,132 @@ Public Class Fatture
         Assert.AreEqual(2, Pdf(cartella, 2))
     End Sub
 
+    ' Modifica Ricevuta Fiscale: receipt 1 of March 2025 picked, a row added, the payment changed, the preview
+    ' looked at, then MODIFICA.
+    <Test>
+    Public Sub ModRicevutaFiscaleModificaRigheEPagamento()
+        ModificaRicevuta(False)
+    End Sub
+
+    <Test>
+    Public Sub zModRicevutaFiscaleModificaRigheEPagamento()
+        ModificaRicevuta(True)
+    End Sub
+
+    Private Sub ModificaRicevuta(ByVal remoto As Boolean)
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Dim anteprime As New List(Of String)
+        Dim timer As Timer = ChiudiAnteprime(anteprime)
+        Try
+            If remoto Then PassaAMySql(principale)
+            Scrivi(remoto, DatiSocietari & DueClienti & Tabelle & UnaRicevuta)
+            messaggi.Clear()
+            Premi(principale, "ToolStripMenuItem19")
+            Dim form As Form = Modulo(If(remoto, "zModRicevutaFiscale", "ModRicevutaFiscale"))
+            Attendi(Function() form.Visible)
+            Scegli(form, "ComboBox1", "2025")
+            Scegli(form, "ComboBox9", "3")
+            Scegli(form, "ComboBox7", "1")
+            Assert.AreEqual(1, CType(Casella(form, "DataGridView1"), DataGridView).RowCount)
+            Assert.AreEqual("Verdi", Casella(form, "TextBox19").Text)
+            Riga(form, "1", "Astuccio", "10", "22", "0")
+            Scegli(form, "ComboBox4", "Bonifico")
+            Clic(form, "Button7") ' ANTEPRIMA
+            Clic(form, "Button6") ' MODIFICA
+            Assert.AreEqual(1, anteprime.Count)
+        Finally
+            timer.Stop()
+            Esci(principale)
+        End Try
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+        Assert.AreEqual("1|10|3|2025|Bonifico", Leggi(remoto, "SELECT Numero,Giorno,Mese,Anno,Pagamento FROM RicevuteFiscali"))
+        Assert.AreEqual("Montatura|2|100" & vbLf & "Astuccio|1|10", Leggi(remoto, "SELECT Descrizione,Quantità,PrezzoUni FROM ContenutoRicevutaFiscale ORDER BY ID"))
+    End Sub
+
+    ' Cancella Ricevuta Fiscale: receipt 1 of March 2025 picked, its client and rows shown, then ELIMINA,
+    ' answered Yes: the receipt and its rows are gone.
+    <Test>
+    Public Sub DelRicevutaFiscaleEliminaLaRicevuta()
+        CancellaRicevuta(False)
+    End Sub
+
+    <Test>
+    Public Sub zDelRicevutaFiscaleEliminaLaRicevuta()
+        CancellaRicevuta(True)
+    End Sub
+
+    Private Sub CancellaRicevuta(ByVal remoto As Boolean)
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Try
+            If remoto Then PassaAMySql(principale)
+            Scrivi(remoto, DatiSocietari & DueClienti & Tabelle & UnaRicevuta)
+            messaggi.Clear()
+            Premi(principale, "ToolStripMenuItem20")
+            Dim form As Form = Modulo(If(remoto, "zDelRicevutaFiscale", "DelRicevutaFiscale"))
+            Attendi(Function() form.Visible)
+            Scegli(form, "ComboBox1", "2025")
+            Scegli(form, "ComboBox9", "3")
+            Scegli(form, "ComboBox7", "1")
+            Dim righe As DataGridView = Casella(form, "DataGridView1")
+            Assert.AreEqual("Montatura|2", righe.Rows(0).Cells(3).Value & "|" & righe.Rows(0).Cells(1).Value)
+            Assert.AreEqual("Verdi", Casella(form, "TextBox19").Text)
+            Clic(form, "Button6") ' ELIMINA
+            StringAssert.StartsWith("Eliminare", messaggi(0))
+        Finally
+            Esci(principale)
+        End Try
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+        For Each tabella As String In {"RicevuteFiscali", "ContenutoRicevutaFiscale"}
+            Assert.AreEqual("0", Leggi(remoto, "SELECT count(*) FROM " & tabella), tabella)
+        Next
+    End Sub
+
+    ' Lista Ricevute Fiscali: the list shows receipt 1 of March 2025 with its client's surname and name, a
+    ' click on it shows the receipt, and its preview is printed.
+    <Test>
+    Public Sub VisualRicevutaFiscaleElencaMostraEStampa()
+        ListaRicevute(False)
+    End Sub
+
+    <Test>
+    Public Sub zVisualRicevutaFiscaleElencaMostraEStampa()
+        ListaRicevute(True)
+    End Sub
+
+    Private Sub ListaRicevute(ByVal remoto As Boolean)
+        Dim cartella As String = ""
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Dim anteprime As New List(Of String)
+        Dim timer As Timer = ChiudiAnteprime(anteprime, True)
+        Try
+            If remoto Then PassaAMySql(principale)
+            Scrivi(remoto, DatiSocietari & DueClienti & Tabelle & UnaRicevuta)
+            messaggi.Clear()
+            Premi(principale, "ToolStripMenuItem21")
+            Dim form As Form = Modulo(If(remoto, "zVisualRicevutaFiscale", "VisualRicevutaFiscale"))
+            Attendi(Function() form.Visible)
+            Dim lista As DataGridView = Casella(form, "DataGridView4")
+            Dim riga As String = String.Join("|", lista.Rows(0).Cells.Cast(Of DataGridViewCell).Select(Function(c) c.Value & ""))
+            StringAssert.StartsWith("2025|3|10|1|", riga)
+            StringAssert.Contains("Verdi Anna", riga)
+            lista.CurrentCell = lista.Rows(0).Cells(0)
+            Invoca(lista, "OnMouseClick", New MouseEventArgs(MouseButtons.Left, 1, 10, 30, 0))
+            Assert.AreEqual("Montatura", CType(Casella(form, "DataGridView1"), DataGridView).Rows(0).Cells(3).Value)
+            cartella = Stampante()
+            Clic(form, "Button7") ' ANTEPRIMA, then its Stampa
+            Assert.AreEqual(1, anteprime.Count)
+            Assert.AreEqual(0, messaggi.Count, String.Join(" / ", messaggi))
+        Finally
+            timer.Stop()
+            Esci(principale)
+        End Try
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+        Assert.AreEqual(1, Pdf(cartella, 1))
+    End Sub
+
     ' The shop's header (the company data) that the invoice forms ask for before they open.
     Private Const DatiSocietari As String = "INSERT INTO DatiFatture (ID,Nome,Via,N,CAP,Citta,Stato,Piva,CF,Reg,Logo) VALUES (0,'Ottica Prova','Via Dante','3','20100','Milano','Italia','01234567890','01234567890','','');"
 
@@ -486,6 +612,14 @@ Public Class Fatture
         "INSERT INTO IvaFattureR (IDFattura,IVA1,IVA2,IVA3,IVA4) VALUES (1,0,4,10,22);" &
         "INSERT INTO ClienteFatturaR (Fattura,RagSociale,Cognome,Nome,Via,N,CAP,Città,Piva,CF,Stato,Provincia,Intestazione) VALUES (1,'Lenti Srl','','','','','','','01111111111','','','','R');" &
         "INSERT INTO ContenutoFatturaR (Fattura,Descrizione,Un,Quantità,PrezzoUni,AliquotaIVA,Sconto,CODICE,Prez3) VALUES (1,'Lenti','pz',5,40,0.22,0,'',40);"
+
+    ' Receipt 1 of 10 March 2025 to the second client, one row, as Emetti Ricevuta Fiscale writes it.
+    Private Const UnaRicevuta As String = "INSERT INTO RicevuteFiscali (Numero,Giorno,Mese,Anno,Pagamento,ST,SIN,SIM,ARTIVA) VALUES (1,10,3,2025,'Contanti','0,00','0,00','0,00','');" &
+        "INSERT INTO IntestazioneRicevutaFiscale (Fattura,Nome,Via,N,CAP,Citta,Stato,Piva,CF,Reg,Logo) VALUES (1,'Ottica Prova','Via Dante','3','20100','Milano','Italia','01234567890','01234567890','','');" &
+        "INSERT INTO IvaRicFisc (IDFattura,IVA1,IVA2,IVA3,IVA4) VALUES (1,0,4,10,22);" &
+        "INSERT INTO ClienteRicevutaFiscale (Fattura,RagSociale,Cognome,Nome,Via,N,CAP,Città,Piva,CF,Stato,Provincia,Intestazione) VALUES (1,'','Verdi','Anna','','','','','','VRDNNA','','','CN');" &
+        "INSERT INTO ContenutoRicevutaFiscale (Fattura,Descrizione,Un,Quantità,PrezzoUni,AliquotaIVA,Sconto,CODICE,Prez3) VALUES (1,'Montatura','pz',2,100,0.22,0,'',100);" &
+        "INSERT INTO Table01 (CampoA7,CampoA8) VALUES ('1','');"
 
     ' An item of a list of the form picked by its text.
     Private Shared Sub Scegli(ByVal form As Form, ByVal lista As String, ByVal voce As String)

@@ -725,6 +725,7 @@ Partial Class DelRicevutaFiscale
         Me.PrintPreviewDialog1.Visible = False
         Me.PrintDialog1.UseEXDialog = True
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.ClientSize = New System.Drawing.Size(990, 620)
         Me.AutoScroll = True
         Me.Controls.Add(Me.TextBox23)
         Me.Controls.Add(Me.Label31)

@@ -78,8 +78,8 @@ errore:
         If ComboBox7.Enabled = True Then cancellafattura()
         If ComboBox9.Text <> "Selezionare" Then
             ComboBox7.Enabled = True
-            riempinumeri()
             cancellafattura()
+            riempinumeri()
         End If
     End Sub
 
@@ -208,14 +208,14 @@ errore:
         Dim cmd2 As New OleDbCommand(stringasql, objConnection)
         Dim datadr2 As OleDbDataReader = cmd2.ExecuteReader
         datadr2.Read()
-        ' Company and surname give "RagSociale (Nome Cognome)", a surname alone gives "Nome
-        ' Cognome", and otherwise the company name stands alone. ComboBox8 is selected by that
+        ' Company and surname give "RagSociale (Cognome Nome)", a surname alone gives "Cognome
+        ' Nome", and otherwise the company name stands alone. ComboBox8 is selected by that
         ' text.
         If datadr2(0).ToString <> "" And datadr2(1).ToString <> "" Then
-            ComboBox8.SelectedItem = datadr2(0).ToString + " (" + datadr2(2).ToString + " " + datadr2(1).ToString + ")"
+            ComboBox8.SelectedItem = datadr2(0).ToString + " (" + datadr2(1).ToString + " " + datadr2(2).ToString + ")"
         Else
             If datadr2(0).ToString = "" And datadr2(1).ToString <> "" Then
-                ComboBox8.SelectedItem = datadr2(2).ToString + " " + datadr2(1).ToString
+                ComboBox8.SelectedItem = datadr2(1).ToString + " " + datadr2(2).ToString
             Else
                 ComboBox8.SelectedItem = datadr2(0).ToString
             End If

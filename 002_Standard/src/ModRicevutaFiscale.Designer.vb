@@ -743,36 +743,38 @@ Partial Class ModRicevutaFiscale
         'Label33
         '
         Me.Label33.AutoSize = True
-        Me.Label33.Location = New System.Drawing.Point(12, 626)
+        Me.Label33.Location = New System.Drawing.Point(4, 441)
         Me.Label33.Name = "Label33"
         Me.Label33.TabIndex = 900
-        Me.Label33.Text = "Label33"
+        Me.Label33.Text = "Tipologia spesa TS :"
+        Me.Label33.Size = New System.Drawing.Size(105, 13)
         '
         'ComboBox10
         '
-        Me.ComboBox10.Location = New System.Drawing.Point(162, 626)
+        Me.ComboBox10.Location = New System.Drawing.Point(112, 438)
         Me.ComboBox10.Name = "ComboBox10"
-        Me.ComboBox10.Size = New System.Drawing.Size(140, 21)
+        Me.ComboBox10.Size = New System.Drawing.Size(50, 21)
         Me.ComboBox10.TabIndex = 901
         '
         'Button14
         '
-        Me.Button14.Location = New System.Drawing.Point(312, 626)
+        Me.Button14.Location = New System.Drawing.Point(166, 437)
         Me.Button14.Name = "Button14"
-        Me.Button14.Size = New System.Drawing.Size(140, 23)
+        Me.Button14.Size = New System.Drawing.Size(60, 23)
         Me.Button14.TabIndex = 902
-        Me.Button14.Text = "Button14"
+        Me.Button14.Text = "Applica"
         Me.Button14.UseVisualStyleBackColor = True
         '
         'Button15
         '
-        Me.Button15.Location = New System.Drawing.Point(462, 626)
+        Me.Button15.Location = New System.Drawing.Point(230, 437)
         Me.Button15.Name = "Button15"
-        Me.Button15.Size = New System.Drawing.Size(140, 23)
+        Me.Button15.Size = New System.Drawing.Size(26, 23)
         Me.Button15.TabIndex = 903
-        Me.Button15.Text = "Button15"
+        Me.Button15.Text = "?"
         Me.Button15.UseVisualStyleBackColor = True
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.ClientSize = New System.Drawing.Size(990, 620)
         Me.AutoScroll = True
         Me.Controls.Add(Me.Label33)
         Me.Controls.Add(Me.Button15)

@@ -766,6 +766,7 @@ Partial Class VisualRicevutaFiscale
         Me.PrintPreviewDialog1.Visible = False
         Me.PrintDialog1.UseEXDialog = True
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.ClientSize = New System.Drawing.Size(1000, 750)
         Me.AutoScroll = True
         Me.Controls.Add(Me.Label32)
         Me.Controls.Add(Me.ComboBox10)

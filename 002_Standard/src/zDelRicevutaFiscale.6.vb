@@ -119,10 +119,9 @@ errorHandler:
         ' month.
         If ComboBox9.Text <> "Selezionare" Then
             ComboBox7.Enabled = True
-            riempinumeri()
-            ' This runs after riempinumeri, so it follows the load that selecting the first number
-            ' has already triggered.
+            ' Cleared first: riempinumeri may select the first number and load it.
             cancellafattura()
+            riempinumeri()
         End If
     End Sub
 

@@ -144,8 +144,8 @@ errorHand:
         ' month.
         If ComboBox9.Text <> "Selezionare" Then
             ComboBox7.Enabled = True
-            riempinumeri()
             cancellafattura()
+            riempinumeri()
         End If
 
 
@@ -317,12 +317,12 @@ errorHand:
             MYDATAREADERp = commandap.ExecuteReader
             MYDATAREADERp.Read()
             If MYDATAREADERp.Item(0).ToString <> "" And MYDATAREADERp.Item(1).ToString <> "" Then
-                ' The text must match an entry of ComboBox8 exactly, in the form "RagSociale (Nome
-                ' Cognome)" when both company and surname are set, "Nome Cognome" with no company,
+                ' The text must match an entry of ComboBox8 exactly, in the form "RagSociale (Cognome
+                ' Nome)" when both company and surname are set, "Cognome Nome" with no company,
                 ' otherwise the company alone.
-                ComboBox8.SelectedItem = MYDATAREADERp.Item(0).ToString & " (" & MYDATAREADERp.Item(2).ToString & " " & MYDATAREADERp.Item(1).ToString & ")"
+                ComboBox8.SelectedItem = MYDATAREADERp.Item(0).ToString & " (" & MYDATAREADERp.Item(1).ToString & " " & MYDATAREADERp.Item(2).ToString & ")"
             ElseIf MYDATAREADERp.Item(0).ToString = "" And MYDATAREADERp.Item(1).ToString <> "" Then
-                ComboBox8.SelectedItem = MYDATAREADERp.Item(2).ToString & " " & MYDATAREADERp.Item(1).ToString
+                ComboBox8.SelectedItem = MYDATAREADERp.Item(1).ToString & " " & MYDATAREADERp.Item(2).ToString
             Else
                 ComboBox8.SelectedItem = MYDATAREADERp.Item(0).ToString
             End If
