@@ -590,6 +590,50 @@ Public Class Fatture
         Assert.AreEqual(1, Pdf(cartella, 1))
     End Sub
 
+    ' Contabilità > Numerazioni/Date: invoice 1 of 10 March 2025 found among the invoices of 2025, its day and
+    ' month changed to 12 April, then Modifica, answered Yes.
+    <Test>
+    Public Sub NumerazioniDateCambiaLaDataDiUnaFattura()
+        NumerazioniDate(False)
+    End Sub
+
+    <Test>
+    Public Sub zNumerazioniDateCambiaLaDataDiUnaFattura()
+        NumerazioniDate(True)
+    End Sub
+
+    Private Sub NumerazioniDate(ByVal remoto As Boolean)
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Try
+            If remoto Then PassaAMySql(principale)
+            Scrivi(remoto, DatiSocietari & DueClienti & Tabelle & UnaFattura)
+            messaggi.Clear()
+            Premi(principale, "NumerazioniDateToolStripMenuItem")
+            Dim form As Form = Modulo(If(remoto, "zNumerazioniDateContabilità", "NumerazioniDateContabilità"))
+            Attendi(Function() form.Visible)
+            CType(Casella(form, "RadioButton1"), RadioButton).Checked = True ' Fatture
+            CType(Casella(form, "CheckBox1"), CheckBox).Checked = True
+            CType(Casella(form, "NumericUpDown1"), NumericUpDown).Value = 2025
+            Clic(form, "Button2") ' RICERCA
+            Dim lista As DataGridView = Casella(form, "DataGridView4")
+            Assert.AreEqual(1, lista.RowCount)
+            lista.CurrentCell = lista.Rows(0).Cells(1)
+            Invoca(lista, "OnCellClick", New DataGridViewCellEventArgs(1, 0))
+            Assert.AreEqual("2025|3|10|1", String.Join("|", {"TextBox1", "TextBox2", "TextBox3", "TextBox4"}.Select(Function(n) Casella(form, n).Text)))
+            StringAssert.Contains("Verdi", Casella(form, "TextBox6").Text)
+            Casella(form, "TextBox2").Text = "4"
+            Casella(form, "TextBox3").Text = "12"
+            Clic(form, "Button1") ' Modifica
+            Assert.AreEqual(1, messaggi.Count, String.Join(" / ", messaggi))
+            StringAssert.StartsWith("Modificare Fatture N°1", messaggi(0))
+        Finally
+            Esci(principale)
+        End Try
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+        Assert.AreEqual("1|12|4|2025", Leggi(remoto, "SELECT Numero,Giorno,Mese,Anno FROM Fatture"))
+    End Sub
+
     ' The shop's header (the company data) that the invoice forms ask for before they open.
     Private Const DatiSocietari As String = "INSERT INTO DatiFatture (ID,Nome,Via,N,CAP,Citta,Stato,Piva,CF,Reg,Logo) VALUES (0,'Ottica Prova','Via Dante','3','20100','Milano','Italia','01234567890','01234567890','','');"
 
