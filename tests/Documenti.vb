@@ -339,6 +339,71 @@ Public Class Documenti
         Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
     End Sub
 
+    <Test>
+    Public Sub ListaOrdinazioniMostraLOrdineELoInviaPerMail()
+        ListaOrdinazioni(False)
+    End Sub
+
+    <Test>
+    Public Sub zListaOrdinazioniMostraLOrdineELoInviaPerMail()
+        ListaOrdinazioni(True)
+    End Sub
+
+    ' The order mailed to its supplier from the list (Button19, ScriviMail2) reaches the SMTP
+    ' stand-in on port 25, which the mail settings (SMTP, DatiMail) point at.
+    Private Shared Sub ListaOrdinazioni(ByVal remota As Boolean)
+        Dim posta As String = Path.Combine(Application.StartupPath, "Posta")
+        If Directory.Exists(posta) Then Directory.Delete(posta, True)
+        Dim smtp As Process = Process.Start(New ProcessStartInfo("mono", """" & Path.Combine(Application.StartupPath, "Smtp.exe") & """ 25 """ & posta & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        smtp.StandardOutput.ReadLine() ' listening
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Inizia(messaggi, remota)
+        Try
+            Leggi(remota, "INSERT INTO SMTP (ID,SMTP) VALUES (0,'127.0.0.1'); INSERT INTO DatiMail (ID,Mail,Mittente) VALUES (0,'negozio@ottica.example','Ottica Prova');")
+            Emetti(principale, "NuovaOrdinazioneToolStripMenuItem", If(remota, "zInsOrdinazione", "InsOrdinazione"), nota:="60", confermata:=True)
+            messaggi.Clear()
+            Premi(principale, "ToolStripMenuItem60")
+            Dim lista As Form = Modulo(If(remota, "zVisualOrdinazione", "VisualOrdinazione"))
+            Elenco(lista, "Bianchi Mario")
+            Assert.IsTrue(CType(Casella(lista, "CheckBox4"), CheckBox).Checked)
+            Dim fornitori As ComboBox = Casella(lista, "ComboBox11")
+            Scegli(lista, "ComboBox11", fornitori.Items.IndexOf("Lenti Srl"))
+            Clic(lista, "Button19")
+            Dim mail As Form = Modulo(If(remota, "zScriviMail2", "ScriviMail2"))
+            Assert.AreEqual("ordini@lenti.example", Casella(mail, "TextBox4").Text)
+            Casella(mail, "TextBox6").Text = "Ordine 1"
+            Clic(mail, "Button1")
+            AttendiLavoro(Casella(mail, "BackgroundWorker1"), 300)
+        Finally
+            Esci(principale)
+            smtp.Kill()
+        End Try
+        Dim eml As String() = Directory.GetFiles(posta, "*.eml")
+        Assert.AreEqual(1, eml.Length, String.Join(" / ", messaggi))
+        StringAssert.Contains("To: ordini@lenti.example", File.ReadAllText(eml(0)))
+        StringAssert.Contains("Subject: Ordine 1", File.ReadAllText(eml(0)))
+        Dim registro As String = Path.Combine(Application.StartupPath, "Error.log")
+        Assert.IsFalse(File.Exists(registro) AndAlso File.ReadAllText(registro).Contains("in Form " & If(remota, "zVisualOrdinazione", "VisualOrdinazione") & " "), "Error.log")
+    End Sub
+
+    <Test>
+    Public Sub ListaOrdinazioniMostraUnOrdineSenzaRighe()
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Inizia(messaggi, False)
+        Try
+            Sqlite("Database.mdb", "INSERT INTO Ordinazioni (Numero,Giorno,Mese,Anno,Pagamento,Validita,Confermato,Consegnata,GiorniConsegna) VALUES (1,1,1," & Now.Year & ",'Contanti','60','NO',0,0);" &
+                   "INSERT INTO ClienteOrdinazione (Fattura,RagSociale,Cognome,Nome,Intestazione) VALUES (1,'Lenti Srl','Bianchi','Mario','CN');")
+            Premi(principale, "ToolStripMenuItem60")
+            Dim lista As Form = Modulo("VisualOrdinazione")
+            Clicca(Casella(lista, "DataGridView4"), 0)
+            Assert.AreEqual("Bianchi", Casella(lista, "TextBox19").Text)
+            Assert.AreEqual(0, CType(Casella(lista, "DataGridView1"), DataGridView).RowCount)
+            Assert.IsEmpty(messaggi)
+        Finally
+            Esci(principale)
+        End Try
+    End Sub
+
     ' The program started and logged in (Accedi), switched to MariaDB where remota, with the data of
     ' Anagrafiche on the storage in use; the messages shown so far are dropped.
     Private Shared Function Inizia(ByVal messaggi As List(Of String), ByVal remota As Boolean) As Form

@@ -283,9 +283,8 @@ L0:
         myReader3 = myCommand3.ExecuteReader()
         myReader3.Read()
         RIGHE_FATTURA = myReader3(0)
-        ' Rows.Add(count) needs a count of at least 1. An order with no lines raises an error
-        ' here, so DataGridView2 and DataGridView3 get no rows.
-        DataGridView1.Rows.Add(RIGHE_FATTURA)
+        ' Rows.Add(count) needs a count of at least 1, so an order with no lines adds none.
+        If RIGHE_FATTURA > 0 Then DataGridView1.Rows.Add(RIGHE_FATTURA)
         ' Four rows, one per rate FIVA1 to FIVA4 in that order, and one totals row in
         ' DataGridView3.
         DataGridView2.Rows.Add(4)

@@ -22,8 +22,6 @@ Partial Class VisualOrdinazione
     'Non modificarla nell'editor del codice.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
-        Me.TextBox24 = New System.Windows.Forms.TextBox
-        Me.Label34 = New System.Windows.Forms.Label
         Me.TextBox13 = New System.Windows.Forms.TextBox
         Me.Label18 = New System.Windows.Forms.Label
         Me.Label17 = New System.Windows.Forms.Label
@@ -154,19 +152,6 @@ Partial Class VisualOrdinazione
         CType(Me.DataGridView1, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.PictureBox5, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.PictureBox6, System.ComponentModel.ISupportInitialize).BeginInit()
-        Me.TextBox24.Location = New System.Drawing.Point(548, 11)
-        Me.TextBox24.Name = "TextBox24"
-        Me.TextBox24.Size = New System.Drawing.Size(60, 20)
-        Me.TextBox24.TabIndex = 597
-        Me.TextBox24.Text = "0"
-        Me.TextBox24.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
-        Me.Label34.AutoSize = True
-        Me.Label34.BackColor = System.Drawing.SystemColors.Control
-        Me.Label34.Location = New System.Drawing.Point(478, 14)
-        Me.Label34.Name = "Label34"
-        Me.Label34.Size = New System.Drawing.Size(64, 13)
-        Me.Label34.TabIndex = 596
-        Me.Label34.Text = "N° Ordinazione : "
         Me.TextBox13.Enabled = False
         Me.TextBox13.Location = New System.Drawing.Point(6, 389)
         Me.TextBox13.Multiline = True
@@ -192,13 +177,13 @@ Partial Class VisualOrdinazione
         Me.Label33.AutoSize = True
         Me.Label33.Location = New System.Drawing.Point(180, 445)
         Me.Label33.Name = "Label33"
-        Me.Label33.Size = New System.Drawing.Size(78, 13)
+        Me.Label33.Size = New System.Drawing.Size(110, 13)
         Me.Label33.TabIndex = 594
-        Me.Label33.Text = "Numerazione : "
+        Me.Label33.Text = "Fornitore per e-mail :"
         Me.ComboBox11.FormattingEnabled = True
-        Me.ComboBox11.Location = New System.Drawing.Point(264, 442)
+        Me.ComboBox11.Location = New System.Drawing.Point(302, 442)
         Me.ComboBox11.Name = "ComboBox11"
-        Me.ComboBox11.Size = New System.Drawing.Size(48, 21)
+        Me.ComboBox11.Size = New System.Drawing.Size(200, 21)
         Me.ComboBox11.TabIndex = 593
         Me.Label32.AutoSize = True
         Me.Label32.Location = New System.Drawing.Point(3, 445)
@@ -747,7 +732,7 @@ Partial Class VisualOrdinazione
         Me.Label3.Name = "Label3"
         Me.Label3.Size = New System.Drawing.Size(85, 13)
         Me.Label3.TabIndex = 522
-        Me.Label3.Text = "Numero Archivio"
+        Me.Label3.Text = "Numero"
         Me.ComboBox7.Enabled = False
         Me.ComboBox7.FormattingEnabled = True
         Me.ComboBox7.Location = New System.Drawing.Point(391, 10)
@@ -875,14 +860,15 @@ Partial Class VisualOrdinazione
         'Label35
         '
         Me.Label35.AutoSize = True
-        Me.Label35.Location = New System.Drawing.Point(12, 753)
+        Me.Label35.Location = New System.Drawing.Point(12, 755)
         Me.Label35.Name = "Label35"
         Me.Label35.TabIndex = 900
-        Me.Label35.Text = "Label35"
+        Me.Label35.Text = "Giorni di consegna :"
         '
         'TextBox1
         '
         Me.TextBox1.Location = New System.Drawing.Point(162, 753)
+        Me.TextBox1.Visible = False
         Me.TextBox1.Name = "TextBox1"
         Me.TextBox1.Size = New System.Drawing.Size(140, 20)
         Me.TextBox1.TabIndex = 901
@@ -890,21 +876,23 @@ Partial Class VisualOrdinazione
         'TextBox2
         '
         Me.TextBox2.Location = New System.Drawing.Point(312, 753)
+        Me.TextBox2.Visible = False
         Me.TextBox2.Name = "TextBox2"
         Me.TextBox2.Size = New System.Drawing.Size(140, 20)
         Me.TextBox2.TabIndex = 902
         '
         'NumericUpDown1
         '
-        Me.NumericUpDown1.Location = New System.Drawing.Point(462, 753)
+        Me.NumericUpDown1.Location = New System.Drawing.Point(120, 753)
         Me.NumericUpDown1.Name = "NumericUpDown1"
-        Me.NumericUpDown1.Size = New System.Drawing.Size(140, 20)
+        Me.NumericUpDown1.Size = New System.Drawing.Size(60, 20)
         Me.NumericUpDown1.TabIndex = 903
         '
         'CheckBox2
         '
         Me.CheckBox2.AutoSize = True
         Me.CheckBox2.Location = New System.Drawing.Point(612, 753)
+        Me.CheckBox2.Visible = False
         Me.CheckBox2.Name = "CheckBox2"
         Me.CheckBox2.TabIndex = 904
         Me.CheckBox2.Text = "CheckBox2"
@@ -914,6 +902,7 @@ Partial Class VisualOrdinazione
         '
         Me.CheckBox3.AutoSize = True
         Me.CheckBox3.Location = New System.Drawing.Point(762, 753)
+        Me.CheckBox3.Visible = False
         Me.CheckBox3.Name = "CheckBox3"
         Me.CheckBox3.TabIndex = 905
         Me.CheckBox3.Text = "CheckBox3"
@@ -922,16 +911,17 @@ Partial Class VisualOrdinazione
         'CheckBox4
         '
         Me.CheckBox4.AutoSize = True
-        Me.CheckBox4.Location = New System.Drawing.Point(12, 781)
+        Me.CheckBox4.Location = New System.Drawing.Point(200, 754)
         Me.CheckBox4.Name = "CheckBox4"
         Me.CheckBox4.TabIndex = 906
-        Me.CheckBox4.Text = "CheckBox4"
+        Me.CheckBox4.Text = "Confermato"
         Me.CheckBox4.UseVisualStyleBackColor = True
         '
         'CheckBox5
         '
         Me.CheckBox5.AutoSize = True
         Me.CheckBox5.Location = New System.Drawing.Point(162, 781)
+        Me.CheckBox5.Visible = False
         Me.CheckBox5.Name = "CheckBox5"
         Me.CheckBox5.TabIndex = 907
         Me.CheckBox5.Text = "CheckBox5"
@@ -940,24 +930,25 @@ Partial Class VisualOrdinazione
         'CheckBox6
         '
         Me.CheckBox6.AutoSize = True
-        Me.CheckBox6.Location = New System.Drawing.Point(312, 781)
+        Me.CheckBox6.Location = New System.Drawing.Point(320, 754)
         Me.CheckBox6.Name = "CheckBox6"
         Me.CheckBox6.TabIndex = 908
-        Me.CheckBox6.Text = "CheckBox6"
+        Me.CheckBox6.Text = "Consegnata"
         Me.CheckBox6.UseVisualStyleBackColor = True
         '
         'Button19
         '
-        Me.Button19.Location = New System.Drawing.Point(462, 781)
+        Me.Button19.Location = New System.Drawing.Point(510, 441)
         Me.Button19.Name = "Button19"
-        Me.Button19.Size = New System.Drawing.Size(140, 23)
+        Me.Button19.Size = New System.Drawing.Size(150, 23)
         Me.Button19.TabIndex = 909
-        Me.Button19.Text = "Button19"
+        Me.Button19.Text = "Invia per e-mail"
         Me.Button19.UseVisualStyleBackColor = True
         '
         'PictureBox7
         '
         Me.PictureBox7.Location = New System.Drawing.Point(612, 781)
+        Me.PictureBox7.Visible = False
         Me.PictureBox7.Name = "PictureBox7"
         Me.PictureBox7.Size = New System.Drawing.Size(32, 32)
         Me.PictureBox7.TabIndex = 910
@@ -965,6 +956,7 @@ Partial Class VisualOrdinazione
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.AutoScroll = True
         Me.BackColor = System.Drawing.SystemColors.GradientInactiveCaption
+        Me.ClientSize = New System.Drawing.Size(1004, 787)
         Me.Controls.Add(Me.CheckBox3)
         Me.Controls.Add(Me.CheckBox2)
         Me.Controls.Add(Me.CheckBox4)
@@ -976,8 +968,6 @@ Partial Class VisualOrdinazione
         Me.Controls.Add(Me.CheckBox6)
         Me.Controls.Add(Me.Label35)
         Me.Controls.Add(Me.NumericUpDown1)
-        Me.Controls.Add(Me.TextBox24)
-        Me.Controls.Add(Me.Label34)
         Me.Controls.Add(Me.TextBox13)
         Me.Controls.Add(Me.Label18)
         Me.Controls.Add(Me.Label17)
@@ -1125,5 +1115,4 @@ Partial Class VisualOrdinazione
     Friend WithEvents PictureBox1 As System.Windows.Forms.PictureBox
     Friend WithEvents PictureBox3 As System.Windows.Forms.PictureBox
     Friend WithEvents PrintDocument2 As System.Drawing.Printing.PrintDocument
-    Friend WithEvents TextBox24 As System.Windows.Forms.TextBox
 End Class

@@ -144,7 +144,7 @@ Partial Class zVisualOrdinazione
         Me.ComboBox11.FormattingEnabled = True
         Me.ComboBox11.Location = New System.Drawing.Point(264, 442)
         Me.ComboBox11.Name = "ComboBox11"
-        Me.ComboBox11.Size = New System.Drawing.Size(48, 21)
+        Me.ComboBox11.Size = New System.Drawing.Size(200, 21)
         Me.ComboBox11.TabIndex = 593
         Me.ComboBox10.FormattingEnabled = True
         Me.ComboBox10.Location = New System.Drawing.Point(47, 442)
@@ -630,55 +630,57 @@ Partial Class zVisualOrdinazione
         'Label35
         '
         Me.Label35.AutoSize = True
-        Me.Label35.Location = New System.Drawing.Point(12, 753)
+        Me.Label35.Location = New System.Drawing.Point(12, 755)
         Me.Label35.Name = "Label35"
         Me.Label35.TabIndex = 900
-        Me.Label35.Text = "Label35"
+        Me.Label35.Text = "Giorni di consegna :"
         '
         'TextBox1
         '
         Me.TextBox1.Location = New System.Drawing.Point(162, 753)
+        Me.TextBox1.Visible = False
         Me.TextBox1.Name = "TextBox1"
         Me.TextBox1.Size = New System.Drawing.Size(140, 20)
         Me.TextBox1.TabIndex = 901
         '
         'NumericUpDown1
         '
-        Me.NumericUpDown1.Location = New System.Drawing.Point(312, 753)
+        Me.NumericUpDown1.Location = New System.Drawing.Point(120, 753)
         Me.NumericUpDown1.Name = "NumericUpDown1"
-        Me.NumericUpDown1.Size = New System.Drawing.Size(140, 20)
+        Me.NumericUpDown1.Size = New System.Drawing.Size(60, 20)
         Me.NumericUpDown1.TabIndex = 902
         '
         'CheckBox4
         '
         Me.CheckBox4.AutoSize = True
-        Me.CheckBox4.Location = New System.Drawing.Point(462, 753)
+        Me.CheckBox4.Location = New System.Drawing.Point(200, 754)
         Me.CheckBox4.Name = "CheckBox4"
         Me.CheckBox4.TabIndex = 903
-        Me.CheckBox4.Text = "CheckBox4"
+        Me.CheckBox4.Text = "Confermato"
         Me.CheckBox4.UseVisualStyleBackColor = True
         '
         'CheckBox6
         '
         Me.CheckBox6.AutoSize = True
-        Me.CheckBox6.Location = New System.Drawing.Point(612, 753)
+        Me.CheckBox6.Location = New System.Drawing.Point(320, 754)
         Me.CheckBox6.Name = "CheckBox6"
         Me.CheckBox6.TabIndex = 904
-        Me.CheckBox6.Text = "CheckBox6"
+        Me.CheckBox6.Text = "Consegnata"
         Me.CheckBox6.UseVisualStyleBackColor = True
         '
         'Button19
         '
-        Me.Button19.Location = New System.Drawing.Point(762, 753)
+        Me.Button19.Location = New System.Drawing.Point(500, 441)
         Me.Button19.Name = "Button19"
-        Me.Button19.Size = New System.Drawing.Size(140, 23)
+        Me.Button19.Size = New System.Drawing.Size(150, 23)
         Me.Button19.TabIndex = 905
-        Me.Button19.Text = "Button19"
+        Me.Button19.Text = "Invia per e-mail"
         Me.Button19.UseVisualStyleBackColor = True
         '
         'PictureBox7
         '
         Me.PictureBox7.Location = New System.Drawing.Point(12, 784)
+        Me.PictureBox7.Visible = False
         Me.PictureBox7.Name = "PictureBox7"
         Me.PictureBox7.Size = New System.Drawing.Size(32, 32)
         Me.PictureBox7.TabIndex = 906
@@ -686,6 +688,7 @@ Partial Class zVisualOrdinazione
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.AutoScroll = True
         Me.BackColor = System.Drawing.SystemColors.GradientInactiveCaption
+        Me.ClientSize = New System.Drawing.Size(1004, 787)
         Me.Controls.Add(Me.PictureBox7)
         Me.Controls.Add(Me.Label35)
         Me.Controls.Add(Me.NumericUpDown1)
