@@ -34,7 +34,7 @@ Public Class Documenti
         Assert.AreEqual("1|" & Now.Year & "|Contanti|Riparazione", Leggi(remota, "SELECT Numero,Anno,Pagamento,nota01 FROM DDT"))
         Assert.AreEqual("Lenti Srl|Bianchi|Mario|Roma", Leggi(remota, "SELECT RagSociale,Cognome,Nome,Città FROM ClienteDDT"))
         Assert.AreEqual("Montatura|2|50|0" & vbLf & "Astuccio|1|5|0", Leggi(remota, "SELECT Descrizione,Quantità,PrezzoUni,CAST(ROUND(AliquotaIVA*100) AS INTEGER) FROM ContenutoDDT ORDER BY ID"))
-        Assert.AreEqual(2, Pdf(cartella, 2).Length)
+        Assert.GreaterOrEqual(Pdf(cartella, 2).Length, 2)
         Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
     End Sub
 
@@ -158,7 +158,7 @@ Public Class Documenti
         Assert.AreEqual("1|" & Now.Year, Leggi(remota, "SELECT Numero,Anno FROM Preventivi"))
         Assert.AreEqual("Rossi|Anna", Leggi(remota, "SELECT Cognome,Nome FROM ClientePreventivo"))
         Assert.AreEqual("Montatura|2|50|22" & vbLf & "Astuccio|1|5|4", Leggi(remota, "SELECT Descrizione,Quantità,PrezzoUni,CAST(ROUND(AliquotaIVA*100) AS INTEGER) FROM ContenutoPreventivo ORDER BY ID"))
-        Assert.AreEqual(2, Pdf(cartella, 2).Length)
+        Assert.GreaterOrEqual(Pdf(cartella, 2).Length, 2)
         Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
     End Sub
 
@@ -273,7 +273,7 @@ Public Class Documenti
         Assert.AreEqual("Lenti Srl|Bianchi|Mario", Leggi(remota, "SELECT RagSociale,Cognome,Nome FROM ClienteOrdinazione"))
         Assert.AreEqual("Montatura|2" & vbLf & "Astuccio|1", Leggi(remota, "SELECT Descrizione,Quantità FROM ContenutoOrdinazione ORDER BY ID"))
         Assert.AreEqual("Montatura|2|NO" & vbLf & "Astuccio|1|NO", Leggi(remota, "SELECT Descrizione,Qta,Consegnata FROM MerceOrdinata ORDER BY ID"))
-        Assert.AreEqual(2, Pdf(cartella, 2).Length)
+        Assert.GreaterOrEqual(Pdf(cartella, 2).Length, 2)
         Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
     End Sub
 
@@ -537,7 +537,8 @@ Public Class Documenti
         Return cartella
     End Function
 
-    ' The PDFs in the printer's folder, once there are quanti of them (a minute at most).
+    ' The PDFs in the printer's folder, once there are quanti of them (a minute at most). The
+    ' printer is the machine's: a job of another program may land there too.
     Private Shared Function Pdf(ByVal cartella As String, ByVal quanti As Integer) As String()
         Dim file As String() = {}
         For i As Integer = 1 To 300
