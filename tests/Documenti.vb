@@ -404,6 +404,39 @@ Public Class Documenti
         End Try
     End Sub
 
+    <Test>
+    Public Sub MerceOrdinataElencaLaMerceDellOrdineESegnaLaConsegna()
+        MerceOrdinata(False)
+    End Sub
+
+    <Test>
+    Public Sub zMerceOrdinataElencaLaMerceDellOrdineESegnaLaConsegna()
+        MerceOrdinata(True)
+    End Sub
+
+    Private Shared Sub MerceOrdinata(ByVal remota As Boolean)
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Inizia(messaggi, remota)
+        Try
+            Emetti(principale, "NuovaOrdinazioneToolStripMenuItem", If(remota, "zInsOrdinazione", "InsOrdinazione"), nota:="60", confermata:=True)
+            messaggi.Clear()
+            Premi(principale, "MerceOrdinataToolStripMenuItem")
+            Dim merce As Form = Modulo(If(remota, "zMerceOrdinata", "MerceOrdinata"))
+            Dim griglia As DataGridView = Casella(merce, "DataGridView1")
+            Dim oggi As String = Now.ToString("dd/MM/yyyy")
+            Dim righe As Func(Of String) = Function() String.Join(vbLf, griglia.Rows.Cast(Of DataGridViewRow).Select(Function(r) String.Join("|", r.Cells.Cast(Of DataGridViewCell).Select(Function(c) c.Value))))
+            Assert.AreEqual(String.Join(vbLf, {"1/" & Now.Year & "|Lenti Srl|Montatura|2|" & oggi & "|" & oggi & "|NO", "1/" & Now.Year & "|Lenti Srl|Astuccio|1|" & oggi & "|" & oggi & "|NO"}), righe())
+            griglia.CurrentCell = griglia.Rows(1).Cells(0)
+            Clic(merce, "Button1")
+            StringAssert.EndsWith("|Montatura|2|" & oggi & "|" & oggi & "|NO" & vbLf & "1/" & Now.Year & "|Lenti Srl|Astuccio|1|" & oggi & "|" & oggi & "|SI", righe())
+            Assert.IsEmpty(messaggi)
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual("Montatura|NO" & vbLf & "Astuccio|SI", Leggi(remota, "SELECT Descrizione,Consegnata FROM MerceOrdinata ORDER BY ID"))
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+    End Sub
+
     ' The program started and logged in (Accedi), switched to MariaDB where remota, with the data of
     ' Anagrafiche on the storage in use; the messages shown so far are dropped.
     Private Shared Function Inizia(ByVal messaggi As List(Of String), ByVal remota As Boolean) As Form

@@ -391,8 +391,8 @@ errHandler:
         anni2 = Data1.Year
 
         Dim Data4 As String
-        ' The order date is written as day/month/year without zero padding.
-        Data4 = giorni2 & "/" & mesi2 & "/" & anni2
+        ' The order date as the server takes it, through Principale.DataMySql as the other two.
+        Data4 = Principale.DataMySql(Data1, "D")
 
         Dim Data3 As Date
         ' The expected date is the order date plus NumericUpDown1 days. For example, 10 days after

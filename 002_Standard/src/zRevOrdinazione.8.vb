@@ -53,8 +53,8 @@ Partial Public Class zRevOrdinazione
         F1 = DD1.Day
         M1 = DD1.Month
         A1 = DD1.Year
-        ' Unpadded day/month/year text, e.g. "5/3/2012".
-        sqlString = F1 & "/" & M1 & "/" & A1
+        ' The order date as the server takes it, through Principale.DataMySql as the other two.
+        sqlString = Principale.DataMySql(DD1, "D")
         ' The delivery date is the order date plus the NumericUpDown days, across month ends:
         ' 28/2/2012 plus 3 gives 2/3/2012.
         DD2 = DD1.AddDays(NumericUpDown1.Value)
@@ -62,7 +62,7 @@ Partial Public Class zRevOrdinazione
         M2 = DD2.Month
         A2 = DD2.Year
         ' DataConsegna and DataPrevista both get this same computed date, passed through
-        ' Principale.DataMySql. The order date in sqlString is not passed through it.
+        ' Principale.DataMySql.
         consegnaString = Principale.DataMySql(CDate(F2 & "/" & M2 & "/" & A2), "D")
         insString = Principale.DataMySql(CDate(F2 & "/" & M2 & "/" & A2), "D")
         comando = "SELECT Count(*) FROM MerceOrdinata WHERE IDOrdinazione=" & IDOrd
