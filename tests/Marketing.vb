@@ -1,0 +1,454 @@
+Imports System.IO
+Imports System.Text
+Imports MySql.Data.MySqlClient
+Imports NUnit.Framework
+
+' The marketing jobs (mail, SMS, offers, flyers, fidelity cards, rewards, statistics, e-commerce),
+' each started from its menu item in Principale with the administrator logged in, on the Access files
+' and, for the z twins, on MariaDB after the switch made through ServerRemoto's own code.
+<TestFixture>
+Public Class Marketing
+
+    Private Const Server As String = "Data Source=127.0.0.1;Database=contabilita;User=ottica;Password=ottica;"
+
+    ' Anagrafiche > Invio e-mail: the mail settings (Opzioni > e-mail, DatiMail) point at the SMTP
+    ' stand-in; ScriviMailM sends the message and its attachment to every client, in the background.
+    <Test>
+    Public Sub InvioEmailATuttiIClienti()
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Dim posta As String()
+        Try
+            Sqlite("Database.mdb", "INSERT INTO Anagrafica (RagioneSociale,Cognome,Nome,Mail1) VALUES ('','Rossi','Mario','mario@example.org'),('','Bianchi','Anna','anna@example.org')")
+            Premi(principale, "ToolStripMenuItem25")
+            Dim dati As Form = Modulo("DatiMail")
+            Casella(dati, "TextBox1").Text = "negozio@ottica.example"
+            Casella(dati, "TextBox2").Text = "Ottica Prova"
+            Casella(dati, "TextBox3").Text = "127.0.0.1"
+            CType(Casella(dati, "Button1"), Button).PerformClick()
+            posta = InviaMail(principale, "ScriviMailM")
+        Finally
+            Esci(principale)
+        End Try
+        ControllaMail(posta, messaggi)
+        StringAssert.StartsWith("Inviata Mail a Tutti iClienti", Sqlite("Database.mdb", "SELECT Testo FROM Operazioni ORDER BY ID DESC LIMIT 1"))
+    End Sub
+
+    ' The same on MariaDB: zScriviMailM reads the settings and the clients from the remote database.
+    <Test>
+    Public Sub InvioEmailATuttiIClientiSuMySql()
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Dim posta As String()
+        Try
+            PassaAMySql(principale)
+            messaggi.Clear()
+            MySqlEsegui("INSERT INTO DatiMail (ID,Mail,Mittente) VALUES (0,'negozio@ottica.example','Ottica Prova')")
+            MySqlEsegui("INSERT INTO SMTP (ID,SMTP) VALUES (0,'127.0.0.1')")
+            MySqlEsegui("INSERT INTO Anagrafica (RagioneSociale,Cognome,Nome,Mail1) VALUES ('','Rossi','Mario','mario@example.org'),('','Bianchi','Anna','anna@example.org')")
+            posta = InviaMail(principale, "zScriviMailM")
+        Finally
+            Esci(principale)
+        End Try
+        ControllaMail(posta, messaggi)
+        StringAssert.StartsWith("Inviata Mail a Tutti iClienti", MySqlLeggi("SELECT Testo FROM Operazioni ORDER BY ID DESC LIMIT 1"))
+    End Sub
+
+    ' Anagrafiche > Invio SMS: the program starts the SMS program beside it (Sms_Pub.exe, its stand-in),
+    ' which lists the clients; the text written in its window goes to each client with a mobile number.
+    ' The SMS module stays locked here (ModuloSMS finds no unlock row): the test begins behind that
+    ' check, with TextBoxSMS at "1" as ModuloSMS leaves it for an unlocked module.
+    <Test>
+    Public Sub InvioSMSAiClienti()
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Try
+            Sqlite("Dati_SMS.mdb", "DROP TABLE IF EXISTS Inviati")
+            Sqlite("Database.mdb", "INSERT INTO Anagrafica (RagioneSociale,Cognome,Nome,Cell1) VALUES ('','Rossi','Mario','3331112222'),('','Bianchi','Anna','3334445555'),('','Verdi','Luca','')")
+            Casella(principale, "TextBoxSMS").Text = "1"
+            Premi(principale, "SMSToolStripMenuItem")
+            ' The SMS program's window, written in and sent (Invia is its default button), as a user does.
+            Xdotool("search --sync --name ""^Invio SMS$"" windowfocus --sync type --delay 20 ""Occhiali pronti""")
+            Xdotool("key Return")
+            Attendi(Function() Sqlite("Dati_SMS.mdb", "SELECT count(*) FROM sqlite_master WHERE name='Inviati'") = "1")
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual("Rossi Mario|3331112222|Occhiali pronti" & vbLf & "Bianchi Anna|3334445555|Occhiali pronti", Sqlite("Dati_SMS.mdb", "SELECT Nome,Numero,Testo FROM Inviati ORDER BY ID"))
+        Assert.AreEqual(Path.Combine(Application.StartupPath, "Database.mdb"), Sqlite("Database.mdb", "SELECT Percorso FROM SMS WHERE ID=0").Replace("\", "/"))
+    End Sub
+
+    ' Acquisisci Nuovi Clienti opens the marketing page only when the maker's site answers; it can't be
+    ' had here, so the program says what the function needs.
+    <Test>
+    Public Sub AcquisisciNuoviClientiChiedeInternet()
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Try
+            Premi(principale, "TrovaNuoviClientiToolStripMenuItem")
+            Attendi(Function() messaggi.Count > 0)
+            Assert.AreEqual("Questa funzione è disponibile solamente se si dispone di un collegamento ad internet!", messaggi(0))
+        Finally
+            Esci(principale)
+        End Try
+    End Sub
+
+    ' Merce > Volantini Promozionali > Gestione Offerte: two goods found by their description, an offer
+    ' prepared from each and saved, then the first reloaded from the list and its price modified.
+    <Test>
+    Public Sub GestioneOfferteSalvaEModifica()
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Try
+            Sqlite("Database.mdb", "INSERT INTO Merce (CODBAR,Campo1) VALUES ('8001','Montatura Rossa'),('8002','Montatura Blu')")
+            Offerte(principale, "GestioneOfferte")
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual("10001|Montatura Rossa|8001|39.9" & vbLf & "10002|Montatura Blu|8002|59.0", Sqlite("Database.mdb", "SELECT CodiceOfferta,Titolo,Codice1,prezz1 FROM OfferteVolantini ORDER BY ID"))
+        Assert.AreEqual({"Offerta Salvata", "Offerta Salvata", "Offerta Modificata"}, messaggi.Take(3).ToArray())
+    End Sub
+
+    ' The same on MariaDB with zGestioneOfferte.
+    <Test>
+    Public Sub GestioneOfferteSalvaEModificaSuMySql()
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Try
+            PassaAMySql(principale)
+            messaggi.Clear()
+            MySqlEsegui("INSERT INTO Merce (CODBAR,Campo1) VALUES ('8001','Montatura Rossa'),('8002','Montatura Blu')")
+            Offerte(principale, "zGestioneOfferte")
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual("10001|Montatura Rossa|8001|39.9;10002|Montatura Blu|8002|59", MySqlLeggi("SELECT GROUP_CONCAT(CONCAT_WS('|',CodiceOfferta,Titolo,Codice1,prezz1) ORDER BY ID SEPARATOR ';') FROM OfferteVolantini"))
+        Assert.AreEqual({"Offerta Salvata", "Offerta Salvata", "Offerta Modificata"}, messaggi.Take(3).ToArray())
+    End Sub
+
+    Private Shared Sub Offerte(ByVal principale As Form, ByVal nome As String)
+        Premi(principale, "GestioneOfferteToolStripMenuItem")
+        Dim offerte As Form = Modulo(nome)
+        Casella(offerte, "TextBox1").Text = "Montatura"
+        CType(Casella(offerte, "Button4"), Button).PerformClick()
+        Dim merce As DataGridView = Casella(offerte, "DataGridView1")
+        Assert.AreEqual(2, merce.Rows.Count)
+        For Each prezzo As String() In {New String() {"0", "49,90"}, New String() {"1", "59,00"}}
+            merce.CurrentCell = merce.Rows(CInt(prezzo(0))).Cells(2)
+            CType(Casella(offerte, "Button2"), Button).PerformClick()
+            Casella(offerte, "TextBox19").Text = prezzo(1)
+            CType(Casella(offerte, "Button7"), Button).PerformClick()
+        Next
+        Dim lista As DataGridView = Casella(offerte, "DataGridView2")
+        Assert.AreEqual(2, lista.Rows.Count)
+        lista.CurrentCell = lista.Rows(0).Cells(1)
+        offerte.GetType().GetMethod("DataGridView2_CellDoubleClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(offerte, {lista, New DataGridViewCellEventArgs(1, 0)})
+        Assert.AreEqual("Montatura Rossa", Casella(offerte, "TextBox6").Text)
+        Casella(offerte, "TextBox19").Text = "39,90"
+        CType(Casella(offerte, "Button15"), Button).PerformClick()
+    End Sub
+
+    ' Merce > Volantini Promozionali > Gestione Volantini: two offers found and put in a flyer with a
+    ' blank box, the flyer saved, then picked in the print list and printed in the first layout
+    ' (three boxes a page), which becomes a PDF through cups-pdf.
+    <Test>
+    Public Sub NuovoVolantinoSalvaEStampa()
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Dim pdf As String()
+        Try
+            Sqlite("Database.mdb", "INSERT INTO OfferteVolantini " & OfferteDelVolantino & ";INSERT INTO DatiFatture (ID,Nome) VALUES (0,'Ottica Prova')")
+            pdf = StampaVolantino(principale, "NuovoVolantino")
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual(1, pdf.Length, String.Join(" / ", messaggi))
+        Assert.AreEqual("Volantino Salvato", messaggi(0))
+        Assert.AreEqual("10001|Autunno|AUT1|Offerte d'autunno|2030-11-30", Sqlite("Database.mdb", "SELECT Protocollo,nome,codice,Titolo,date(Validità) FROM VolantiniTot"))
+        Assert.AreEqual("10001|Montatura Rossa|49.9" & vbLf & "10002|Lenti a contatto|19.5" & vbLf & "VUOTO||0.0", Sqlite("Database.mdb", "SELECT CodiceOfferta,Titolo,prezz1 FROM ContenutoVolantini WHERE Protocollo='10001' ORDER BY ID"))
+    End Sub
+
+    ' The same on MariaDB with zNuovoVolantino: the offers and the flyer on the remote database.
+    <Test>
+    Public Sub NuovoVolantinoSalvaEStampaSuMySql()
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Dim pdf As String()
+        Try
+            PassaAMySql(principale)
+            messaggi.Clear()
+            MySqlEsegui("INSERT INTO OfferteVolantini " & OfferteDelVolantino & ";INSERT INTO DatiFatture (ID,Nome) VALUES (0,'Ottica Prova')")
+            pdf = StampaVolantino(principale, "zNuovoVolantino")
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual(1, pdf.Length, String.Join(" / ", messaggi))
+        Assert.AreEqual("Volantino Salvato", messaggi(0))
+        Assert.AreEqual("10001|Autunno|AUT1|Offerte d'autunno|2030-11-30", MySqlLeggi("SELECT CONCAT_WS('|',Protocollo,nome,codice,Titolo,Validità) FROM VolantiniTot"))
+        Assert.AreEqual("10001|Montatura Rossa|49.9;10002|Lenti a contatto|19.5;VUOTO||0", MySqlLeggi("SELECT GROUP_CONCAT(CONCAT_WS('|',CodiceOfferta,Titolo,prezz1) ORDER BY ID SEPARATOR ';') FROM ContenutoVolantini WHERE Protocollo='10001'"))
+    End Sub
+
+    ' Two offers, as Gestione Offerte saves them, and the shop's name that heads the print.
+    Private Const OfferteDelVolantino As String = "(CodiceOfferta,Titolo,Titolo1,Codice1,prezz1,Titolo2,Codice2,prezz2,Titolo3,Codice3,prezz3,imgO,noteO) VALUES " &
+        "('10001','Montatura Rossa','Montatura Rossa','8001',49.9,'','',0,'','',0,'',''),('10002','Lenti a contatto','Lenti a contatto','8002',19.5,'','',0,'','',0,'','')"
+
+    ' Gestione Volantini opened from its menu item (nome: the form the mode opens), the two offers
+    ' put in a flyer with a blank box and saved, the flyer picked in the print list and printed in
+    ' the first layout; the PDF files the print became.
+    Private Shared Function StampaVolantino(ByVal principale As Form, ByVal nome As String) As String()
+        Premi(principale, "NuovoVolantinoToolStripMenuItem")
+        Dim volantino As Form = Modulo(nome)
+        CType(Casella(volantino, "Button4"), Button).PerformClick()
+        Dim offerte As DataGridView = Casella(volantino, "DataGridView1")
+        Assert.AreEqual(2, offerte.Rows.Count)
+        For i As Integer = 0 To 1
+            offerte.CurrentCell = offerte.Rows(i).Cells(1)
+            CType(Casella(volantino, "Button2"), Button).PerformClick()
+        Next
+        CType(Casella(volantino, "Button23"), Button).PerformClick() ' blank box
+        Casella(volantino, "TextBox3").Text = "Autunno"
+        Casella(volantino, "TextBox4").Text = "AUT1"
+        Casella(volantino, "TextBox14").Text = "Offerte d'autunno"
+        CType(Casella(volantino, "DateTimePicker2"), DateTimePicker).Value = New Date(2030, 11, 30)
+        CType(Casella(volantino, "Button1"), Button).PerformClick()
+
+        Dim elenco As DataGridView = Casella(volantino, "DataGridView8")
+        Assert.AreEqual(1, elenco.Rows.Count)
+        elenco.CurrentCell = elenco.Rows(0).Cells(1)
+        Evento(elenco, "OnCellDoubleClick", New DataGridViewCellEventArgs(1, 0))
+        Assert.AreEqual(3, CType(Casella(volantino, "DataGridView7"), DataGridView).Rows.Count)
+        Evento(Casella(volantino, "PictureBox2"), "OnClick", EventArgs.Empty) ' the first layout
+        Return StampaPdf(Sub() CType(Casella(volantino, "Button10"), Button).PerformClick())
+    End Function
+
+    ' Merce > Marketing && Statistiche: the suppliers' situation over a period, from the loads and
+    ' unloads of their goods, valued at the goods' purchase and sale prices.
+    <Test>
+    Public Sub MarketingSituazioneFornitori()
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Dim fornitori As String()
+        Dim totali As String
+        Try
+            Sqlite("Database.mdb", "INSERT INTO Fornitori (ID,RagioneSociale) VALUES (1,'Lenti Srl'),(2,'Montature Spa');" &
+                   "INSERT INTO Merce (ID,Campo1,FornitoreID) VALUES (1,'Lente',1),(2,'Montatura',2);" &
+                   "INSERT INTO Materiale (Merce,PrezzoV,PrezzoA) VALUES (1,30,10),(2,100,40);" &
+                   "INSERT INTO Movimenti (Merce,Data,Tipologia,Quantita) VALUES (1,date('now'),'CARICO',5),(2,date('now'),'CARICO',2),(1,date('now'),'SCARICO',3)")
+            Premi(principale, "StatisticheVenditeToolStripMenuItem")
+            Dim marketing As Form = Modulo("Marketing")
+            CType(Casella(marketing, "CheckBox3"), CheckBox).Checked = True ' loads
+            CType(Casella(marketing, "CheckBox2"), CheckBox).Checked = True ' unloads
+            CType(Casella(marketing, "DateTimePicker4"), DateTimePicker).Value = Date.Today.AddDays(-7)
+            CType(Casella(marketing, "DateTimePicker3"), DateTimePicker).Value = Date.Today
+            CType(Casella(marketing, "Button4"), Button).PerformClick()
+            fornitori = CType(Casella(marketing, "DataGridView6"), DataGridView).Rows.Cast(Of DataGridViewRow).Select(Function(r) String.Join("|", {1, 2, 3, 4, 5, 6}.Select(Function(c) r.Cells(c).Value))).ToArray()
+            totali = String.Join("|", {"TextBox12", "TextBox11", "TextBox10"}.Select(Function(n) Casella(marketing, n).Text))
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual({"Lenti Srl|5|50|3|90|2", "Montature Spa|2|80|0|0,00|2"}, fornitori, String.Join(" / ", messaggi))
+        Assert.AreEqual("130|90|-40", totali)
+    End Sub
+
+    ' Anagrafiche > Tessere Fidelity > Gestione Tessere: the second client's card picked, its GOLD
+    ' product points discharged (SCARICA), confirmed; the other card keeps its points.
+    <Test>
+    Public Sub GestioneTessereScaricaIPuntiDiUnaTessera()
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Try
+            Sqlite("Database.mdb", "INSERT INTO Anagrafica (ID,RagioneSociale,Cognome,Nome) VALUES (1,'','Rossi','Mario'),(2,'','Bianchi','Anna');" &
+                   "INSERT INTO TessereFidelity (Codice,IDCliente,DataIN,PuntiA1,PuntiA4) VALUES ('F001','1','2024-01-15',120,10),('F002','2','2024-02-01',80,5)")
+            Premi(principale, "GestioneCardToolStripMenuItem")
+            Dim tessere As Form = Modulo("TessereFidelity")
+            CType(Casella(tessere, "ComboBox4"), ComboBox).SelectedIndex = 1
+            Assert.AreEqual("80", Casella(tessere, "TextBox2").Text)
+            CType(Casella(tessere, "ComboBox1"), ComboBox).SelectedItem = "PRODOTTI"
+            CType(Casella(tessere, "ComboBox2"), ComboBox).SelectedItem = "GOLD"
+            CType(Casella(tessere, "ComboBox3"), ComboBox).SelectedItem = "SCARICA"
+            CType(Casella(tessere, "Button1"), Button).PerformClick()
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual("F001|120|10" & vbLf & "F002|0|5", Sqlite("Database.mdb", "SELECT Codice,PuntiA1,PuntiA4 FROM TessereFidelity ORDER BY Codice"), String.Join(" / ", messaggi))
+        Assert.AreEqual("SCARICARE LA TESSERA F002 dei punti GOLD riferiti a PRODOTTI?", messaggi(0))
+    End Sub
+
+    ' Gestione Tessere: the first card picked, 30 SILVER points added to its services (AUMENTA),
+    ' the quantity typed in the InputBox; the box shows the new total.
+    <Test>
+    Public Sub GestioneTessereAumentaIPunti()
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Try
+            Sqlite("Database.mdb", "INSERT INTO Anagrafica (ID,RagioneSociale,Cognome,Nome) VALUES (1,'','Rossi','Mario'),(2,'','Bianchi','Anna');" &
+                   "INSERT INTO TessereFidelity (Codice,IDCliente,DataIN,PuntiA1,PuntiA5) VALUES ('F001','1','2024-01-15',120,10),('F002','2','2024-02-01',80,5)")
+            Assert.AreEqual("40", PuntiTessera(principale, "TessereFidelity", "SERVIZI", "SILVER", "AUMENTA", "30", "TextBox6"))
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual("F001|120|40" & vbLf & "F002|80|5", Sqlite("Database.mdb", "SELECT Codice,PuntiA1,PuntiA5 FROM TessereFidelity ORDER BY Codice"), String.Join(" / ", messaggi))
+        Assert.AreEqual("AUMENTA n°30 punti SILVER riferiti a SERVIZI?", messaggi(0))
+    End Sub
+
+    ' The same form on MariaDB (zTessereFidelity): 20 GOLD product points taken off (SCALA).
+    <Test>
+    Public Sub GestioneTessereScalaIPuntiSuMySql()
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Try
+            PassaAMySql(principale)
+            messaggi.Clear()
+            MySqlEsegui("INSERT INTO Anagrafica (ID,RagioneSociale,Cognome,Nome) VALUES (1,'','Rossi','Mario'),(2,'','Bianchi','Anna');" &
+                        "INSERT INTO TessereFidelity (Codice,IDCliente,DataIN,PuntiA1,PuntiA5) VALUES ('F001','1','2024-01-15',120,10),('F002','2','2024-02-01',80,5)")
+            Assert.AreEqual("100", PuntiTessera(principale, "zTessereFidelity", "PRODOTTI", "GOLD", "SCALA", "20", "TextBox2"))
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual("F001|100|10;F002|80|5", MySqlLeggi("SELECT GROUP_CONCAT(CONCAT_WS('|',Codice,PuntiA1,PuntiA5) ORDER BY Codice SEPARATOR ';') FROM TessereFidelity"), String.Join(" / ", messaggi))
+        Assert.AreEqual("SCALA n°20 punti GOLD riferiti a PRODOTTI?", messaggi(0))
+    End Sub
+
+    ' Gestione Tessere opened from its menu item (nome: the form the mode opens), the first card
+    ' picked and the operation run on the points chosen, the quantity typed in the InputBox; the
+    ' box that shows those points afterwards.
+    Private Shared Function PuntiTessera(ByVal principale As Form, ByVal nome As String, ByVal riferimento As String, ByVal tipologia As String, ByVal operazione As String, ByVal punti As String, ByVal risultato As String) As String
+        Premi(principale, "GestioneCardToolStripMenuItem")
+        Dim tessere As Form = Modulo(nome)
+        Assert.AreEqual("2", Casella(tessere, "Label22").Text)
+        CType(Casella(tessere, "ComboBox4"), ComboBox).SelectedIndex = 0
+        Assert.AreEqual("Tessera di Rossi Mario", Casella(tessere, "GroupBox1").Text)
+        CType(Casella(tessere, "ComboBox1"), ComboBox).SelectedItem = riferimento
+        CType(Casella(tessere, "ComboBox2"), ComboBox).SelectedItem = tipologia
+        CType(Casella(tessere, "ComboBox3"), ComboBox).SelectedItem = operazione
+        ' Mono's InputBox is a plain form titled as the code titles it, with one box and OK.
+        Dim timer As New Timer With {.Interval = 100}
+        AddHandler timer.Tick, Sub()
+                                   For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                                       If f.GetType() Is GetType(Form) AndAlso f.Visible AndAlso f.Text = "OPERAZIONE" Then
+                                           f.Controls.OfType(Of TextBox).Single().Text = punti
+                                           f.DialogResult = DialogResult.OK
+                                       End If
+                                   Next
+                               End Sub
+        timer.Start()
+        Try
+            CType(Casella(tessere, "Button1"), Button).PerformClick()
+        Finally
+            timer.Stop()
+        End Try
+        Return Casella(tessere, risultato).Text
+    End Function
+
+    ' Regali > Promozione Bonus shows the card number the rewards programme gives this machine: the
+    ' digits of its volume serial.
+    <Test>
+    Public Sub PromozioneBonusMostraIlNumeroDiTessera()
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Try
+            Premi(principale, "PromozioneBonusToolStripMenuItem")
+            Dim bonus As Form = Modulo("PromozioneBonus")
+            StringAssert.IsMatch("^Numero di Tessera : A? ?([0-9] )+$", Casella(bonus, "Label1").Text)
+            Assert.AreNotEqual("Numero di Tessera : 0 ", Casella(bonus, "Label1").Text)
+        Finally
+            Esci(principale)
+        End Try
+    End Sub
+
+    ' What stampa prints through the print preview (its Stampa pressed, as a user does) on the
+    ' cups-pdf printer: the PDF files it becomes.
+    Private Shared Function StampaPdf(ByVal stampa As Action) As String()
+        Dim cartella As String = Path.Combine(Application.StartupPath, "StampeMarketing")
+        If Directory.Exists(cartella) Then Directory.Delete(cartella, True)
+        EseguiStub("print", "setup", """" & cartella & """")
+        Dim timer As New System.Windows.Forms.Timer With {.Interval = 100}
+        AddHandler timer.Tick, Sub()
+                                   For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                                       If f.GetType().Name = "PrintPreviewDialog" AndAlso f.Visible Then
+                                           Dim pulsanti As ToolStripItemCollection = f.Controls.OfType(Of ToolStrip)().Single().Items
+                                           pulsanti("Stampa").PerformClick()
+                                           pulsanti("Chiudi").PerformClick()
+                                       End If
+                                   Next
+                               End Sub
+        timer.Start()
+        Try
+            stampa()
+        Finally
+            timer.Stop()
+        End Try
+        Dim pdf As String() = {}
+        For i As Integer = 1 To 300
+            pdf = Directory.GetFiles(cartella, "*.pdf", SearchOption.AllDirectories)
+            If pdf.Length > 0 Then Exit For
+            Threading.Thread.Sleep(200)
+        Next
+        Threading.Thread.Sleep(500)
+        Return pdf
+    End Function
+
+    ' An event of the control raised (OnClick, OnCellDoubleClick ...), as the user's click raises it.
+    Private Shared Sub Evento(ByVal controllo As Control, ByVal nome As String, ByVal e As EventArgs)
+        controllo.GetType().GetMethod(nome, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(controllo, {e})
+    End Sub
+
+    ' xdotool (X11 input, as a user gives it) run on the display of the tests, to its end.
+    Private Shared Sub Xdotool(ByVal argomenti As String)
+        Using p As Process = Process.Start(New ProcessStartInfo("xdotool", argomenti) With {.UseShellExecute = False})
+            Assert.IsTrue(p.WaitForExit(60000), "xdotool " & argomenti)
+            Assert.AreEqual(0, p.ExitCode, "xdotool " & argomenti)
+        End Using
+    End Sub
+
+    ' The mail form opened from Anagrafiche > Invio e-mail, filled and sent to all clients with an
+    ' attachment; the messages that the SMTP stand-in stored.
+    Private Function InviaMail(ByVal principale As Form, ByVal nome As String) As String()
+        Dim cartella As String = Path.Combine(Application.StartupPath, "PostaM")
+        If Directory.Exists(cartella) Then Directory.Delete(cartella, True)
+        Dim allegato As String = Path.Combine(Application.StartupPath, "Listino.txt")
+        File.WriteAllText(allegato, "Listino autunno")
+        Dim smtp As Process = Process.Start(New ProcessStartInfo("mono", """" & Path.Combine(Application.StartupPath, "Smtp.exe") & """ 25 """ & cartella & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Try
+            smtp.StandardOutput.ReadLine() ' listening
+            Premi(principale, "InviaEmailToolStripMenuItem")
+            Dim mail As Form = Modulo(nome)
+            Assert.AreEqual("negozio@ottica.example", Casella(mail, "TextBox2").Text)
+            CType(Casella(mail, "CheckBox2"), CheckBox).Checked = True
+            Casella(mail, "TextBox6").Text = "Saldi"
+            Casella(mail, "TextBox3").Text = "Sconti del 20% su tutte le montature."
+            Casella(mail, "TextBox7").Text = allegato
+            CType(Casella(mail, "Button1"), Button).PerformClick()
+            AttendiLavoro(Casella(mail, "BackgroundWorker1"), 600)
+            Return Directory.GetFiles(cartella, "*.eml")
+        Finally
+            smtp.Kill()
+        End Try
+    End Function
+
+    Private Shared Sub ControllaMail(ByVal posta As String(), ByVal messaggi As List(Of String))
+        Assert.AreEqual(2, posta.Length, String.Join(" / ", messaggi))
+        Dim testi As String() = posta.Select(Function(f) File.ReadAllText(f)).ToArray()
+        Assert.AreEqual({"To: anna@example.org", "To: mario@example.org"}, testi.Select(Function(t) t.Split({vbCrLf}, StringSplitOptions.None).First(Function(r) r.StartsWith("To: "))).OrderBy(Function(r) r).ToArray())
+        For Each testo As String In testi
+            StringAssert.Contains("Subject: Saldi", testo)
+            StringAssert.Contains("name=Listino.txt", testo)
+        Next
+        CollectionAssert.Contains(messaggi, "Inviate Correttamente tutte le 2 e-mail.")
+    End Sub
+
+    Private Shared Sub MySqlEsegui(ByVal sql As String)
+        Using cn As New MySqlConnection(Server)
+            cn.Open()
+            Call New MySqlCommand(sql, cn).ExecuteNonQuery()
+        End Using
+    End Sub
+
+    Private Shared Function MySqlLeggi(ByVal sql As String) As String
+        Using cn As New MySqlConnection(Server)
+            cn.Open()
+            Return Convert.ToString(New MySqlCommand(sql, cn).ExecuteScalar())
+        End Using
+    End Function
+
+End Class
