@@ -220,6 +220,44 @@ Public Class Magazzino
         Assert.AreEqual("1|SCARICO|3|1", Leggi(remota, "SELECT Merce,Tipologia,Quantita,Magazzino2 FROM Movimenti WHERE Tipologia='SCARICO'").Replace(".0", ""))
     End Sub
 
+    ' Merce&Magazzini > Spostamento Merce: the goods of Centrale shown (Tutti), two pieces of the
+    ' first moved to Vetrina.
+    <Test>
+    Public Sub SpostamentoMerceTraDueMagazzini()
+        SpostamentoMerce(False)
+    End Sub
+
+    <Test>
+    Public Sub SpostamentoMerceTraDueMagazziniSuMySql()
+        SpostamentoMerce(True)
+    End Sub
+
+    Private Shared Sub SpostamentoMerce(ByVal remota As Boolean)
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = AccediSu(messaggi, remota)
+        Try
+            Esegui(remota, DueMerci)
+            Premi(principale, "SpostamentiToolStripMenuItem")
+            Dim sposta As Form = Modulo(If(remota, "zSpostaMerce", "SpostaMerce"))
+            CType(Casella(sposta, "RadioButton1"), RadioButton).Checked = True ' Tutti
+            Dim partenza As ComboBox = Casella(sposta, "ComboBox1")
+            partenza.SelectedIndex = partenza.Items.IndexOf("Centrale")
+            CType(Casella(sposta, "Button2"), Button).PerformClick()
+            Dim merci As DataGridView = Casella(sposta, "DataGridView1")
+            Assert.AreEqual(2, merci.Rows.Count)
+            merci.CurrentCell = merci.Rows(0).Cells(1)
+            sposta.GetType().GetMethod("DataGridView1_CellContentClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(sposta, {merci, New DataGridViewCellEventArgs(1, 0)})
+            Dim arrivo As ComboBox = Casella(sposta, "ComboBox2")
+            arrivo.SelectedIndex = arrivo.Items.IndexOf("Vetrina")
+            Casella(sposta, "TextBox2").Text = "2"
+            CType(Casella(sposta, "Button1"), Button).PerformClick()
+            Assert.AreEqual({"La merce è stata spostata."}, messaggi.ToArray())
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual("1|SPOSTAMENTO|2|1|2", Leggi(remota, "SELECT Merce,Tipologia,Quantita,Magazzino1,Magazzino2 FROM Movimenti WHERE Tipologia='SPOSTAMENTO'").Replace(".0", ""))
+    End Sub
+
     ' Two warehouses and two items, with their Materiale rows and a load each into Centrale.
     Private Const DueMerci As String =
         "INSERT INTO Magazzino (ID,Nome) VALUES (1,'Centrale'),(2,'Vetrina');" &

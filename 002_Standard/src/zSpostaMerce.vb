@@ -347,7 +347,10 @@ L0:
             objReader3.Close()
             If righeMERCECON > 0 Then
                 Sql3 = "SELECT distinct(Merce) FROM Movimenti WHERE DAta<='" & dataOGGIconv & "' and Magazzino2=" & MAGAZZINO(ComboBox1.SelectedIndex)
-                Dim objCommand4 As New MySqlCommand(Sql3, objConnection)
+                ' The goods are read on the second connection, while each one's movements are
+                ' counted on the first: a MySQL connection runs one reader at a time.
+                If objConnectionbis.State = ConnectionState.Closed Then objConnectionbis.Open()
+                Dim objCommand4 As New MySqlCommand(Sql3, objConnectionbis)
                 Dim objReader4 = objCommand4.ExecuteReader()
                 For yyy = 0 To righeMERCECON - 1
                     objReader4.Read()
@@ -493,7 +496,10 @@ L0:
             objReader3.Close()
             If righeMERCECON > 0 Then
                 Sql3 = "SELECT DISTINCT(Merce) FROM Movimenti WHERE DAta<='" & dataOGGIconv & "'"
-                Dim objCommand4 As New MySqlCommand(Sql3, objConnection)
+                ' The goods are read on the second connection, while each one's movements are
+                ' counted on the first: a MySQL connection runs one reader at a time.
+                If objConnectionbis.State = ConnectionState.Closed Then objConnectionbis.Open()
+                Dim objCommand4 As New MySqlCommand(Sql3, objConnectionbis)
                 Dim objReader4 = objCommand4.ExecuteReader()
                 For yyy = 0 To righeMERCECON - 1
                     objReader4.Read()
@@ -577,6 +583,7 @@ L0:
         If objConnection.State = ConnectionState.Open Then
             objConnection.Close()
         End If
+        If objConnectionbis.State = ConnectionState.Open Then objConnectionbis.Close()
 L0:
         If Err.Number <> 0 Then
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
