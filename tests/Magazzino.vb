@@ -258,6 +258,38 @@ Public Class Magazzino
         Assert.AreEqual("1|SPOSTAMENTO|2|1|2", Leggi(remota, "SELECT Merce,Tipologia,Quantita,Magazzino1,Magazzino2 FROM Movimenti WHERE Tipologia='SPOSTAMENTO'").Replace(".0", ""))
     End Sub
 
+    ' Merce&Magazzini > Ricerca Merce: a piece of the description lists the matching goods; the one
+    ' picked shows its data and its stock in each warehouse.
+    <Test>
+    Public Sub RicercaMerceMostraDatiEGiacenze()
+        RicercaMerce(False)
+    End Sub
+
+    <Test>
+    Public Sub RicercaMerceMostraDatiEGiacenzeSuMySql()
+        RicercaMerce(True)
+    End Sub
+
+    Private Shared Sub RicercaMerce(ByVal remota As Boolean)
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = AccediSu(messaggi, remota)
+        Try
+            Esegui(remota, DueMerci & ";INSERT INTO Movimenti (Merce,Data,Tipologia,Quantita,Magazzino1,Magazzino2) VALUES (1,'2026-01-11','SPOSTAMENTO',2,1,2)")
+            Premi(principale, "RicercaToolStripMenuItem")
+            Dim ricerca As Form = Modulo(If(remota, "zRicercaMerce", "RicercaMerce"))
+            Casella(ricerca, "TextBox14").Text = "RB"
+            Dim descrizioni As ComboBox = Casella(ricerca, "ComboBox2")
+            Assert.AreEqual({"RB2140"}, descrizioni.Items.Cast(Of Object).Select(Function(d) d.ToString()).ToArray())
+            descrizioni.SelectedIndex = 0
+            Dim giacenze As DataGridView = Casella(ricerca, "DataGridView1")
+            Assert.AreEqual("RB2140|130", Casella(ricerca, "TextBox3").Text & "|" & Casella(ricerca, "TextBox9").Text)
+            Assert.AreEqual({"Centrale 3", "Vetrina 2"}, giacenze.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells(2).Value.ToString().Split(" "c)(0) & " " & r.Cells(1).Value.ToString()).ToArray())
+            Assert.AreEqual(0, messaggi.Count, String.Join(" / ", messaggi))
+        Finally
+            Esci(principale)
+        End Try
+    End Sub
+
     ' Two warehouses and two items, with their Materiale rows and a load each into Centrale.
     Private Const DueMerci As String =
         "INSERT INTO Magazzino (ID,Nome) VALUES (1,'Centrale'),(2,'Vetrina');" &
