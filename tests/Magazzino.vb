@@ -290,6 +290,37 @@ Public Class Magazzino
         End Try
     End Sub
 
+    ' Merce&Magazzini > Storico Merce: the movements of an item found by its barcode, one line each.
+    <Test>
+    Public Sub StoricoMerceElencaIMovimenti()
+        StoricoMerce(False)
+    End Sub
+
+    <Test>
+    Public Sub StoricoMerceElencaIMovimentiSuMySql()
+        StoricoMerce(True)
+    End Sub
+
+    Private Shared Sub StoricoMerce(ByVal remota As Boolean)
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = AccediSu(messaggi, remota)
+        Dim righe As String()
+        Try
+            Esegui(remota, DueMerci & ";INSERT INTO Movimenti (Merce,Data,Tipologia,Quantita,Magazzino1,Magazzino2) VALUES (1,'2026-01-11','SPOSTAMENTO',2,1,2),(1,'2026-01-12','SCARICO',1,2,2)")
+            Premi(principale, "StoricoMerceToolStripMenuItem")
+            Dim storico As Form = Modulo(If(remota, "zStoricoMerce", "StoricoMerce"))
+            Casella(storico, "TextBox1").Text = "4006381333931"
+            CType(Casella(storico, "Button1"), Button).PerformClick()
+            righe = CType(Casella(storico, "DataGridView1"), DataGridView).Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells(2).Value.ToString()).ToArray()
+            Assert.AreEqual(0, messaggi.Count, String.Join(" / ", messaggi))
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual({"Effettuato CARICO di n°5 ''RB2140'' nel magazzino CENTRALE",
+                         "Effettuato SPOSTAMENTO di n°2 ''RB2140'' dal magazzino CENTRALE al magazzino VETRINA",
+                         "Effettuato SCARICO di n°1 ''RB2140'' dal magazzino VETRINA"}, righe.Select(Function(r) r.Replace(".0 ", " ")).ToArray())
+    End Sub
+
     ' Two warehouses and two items, with their Materiale rows and a load each into Centrale.
     Private Const DueMerci As String =
         "INSERT INTO Magazzino (ID,Nome) VALUES (1,'Centrale'),(2,'Vetrina');" &
