@@ -321,6 +321,33 @@ Public Class Magazzino
                          "Effettuato SCARICO di n°1 ''RB2140'' dal magazzino VETRINA"}, righe.Select(Function(r) r.Replace(".0 ", " ")).ToArray())
     End Sub
 
+    ' Merce&Magazzini > Statistiche Merce (the Access files only): per supplier, the goods loaded at
+    ' their purchase price and unloaded at their sale price over the days picked, and the totals.
+    <Test>
+    Public Sub StatisticheMerceDeiFornitori()
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Accedi(messaggi)
+        Dim fornitori As String()
+        Dim totali As String
+        Try
+            Sqlite("Database.mdb", "INSERT INTO Fornitori (ID,RagioneSociale) VALUES (1,'Lenti Srl'),(2,'Montature Spa');" & DueMerci &
+                   ";UPDATE Merce SET FornitoreID=ID;UPDATE Movimenti SET Data=date('now');INSERT INTO Movimenti (Merce,Data,Tipologia,Quantita,Magazzino1,Magazzino2) VALUES (1,date('now'),'SCARICO',2,1,1)")
+            Premi(principale, "StatisticheMerceToolStripMenuItem")
+            Dim statistiche As Form = Modulo("StatisticheMerce")
+            CType(Casella(statistiche, "CheckBox1"), CheckBox).Checked = True
+            CType(Casella(statistiche, "CheckBox2"), CheckBox).Checked = True
+            CType(Casella(statistiche, "DateTimePicker1"), DateTimePicker).Value = Date.Today.AddDays(-7)
+            CType(Casella(statistiche, "Button1"), Button).PerformClick()
+            fornitori = CType(Casella(statistiche, "DataGridView1"), DataGridView).Rows.Cast(Of DataGridViewRow).Select(Function(r) String.Join("|", Enumerable.Range(1, 7).Select(Function(c) r.Cells(c).Value))).ToArray()
+            totali = String.Join("|", {"TextBox1", "TextBox2", "TextBox3"}.Select(Function(n) Casella(statistiche, n).Text))
+            Assert.AreEqual(0, messaggi.Count, String.Join(" / ", messaggi))
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual({"Lenti Srl|5|300|2|260|3|-40", "Montature Spa|8|8|0|0,00|8|-8"}, fornitori)
+        Assert.AreEqual("308|260|-48", totali)
+    End Sub
+
     ' Two warehouses and two items, with their Materiale rows and a load each into Centrale.
     Private Const DueMerci As String =
         "INSERT INTO Magazzino (ID,Nome) VALUES (1,'Centrale'),(2,'Vetrina');" &
