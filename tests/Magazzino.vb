@@ -348,6 +348,49 @@ Public Class Magazzino
         Assert.AreEqual("308|260|-48", totali)
     End Sub
 
+    ' Merce&Magazzini > Magazzino > Inserisci Magazzino: a warehouse with its town and a note longer
+    ' than one column, saved.
+    <Test>
+    Public Sub InserisciMagazzinoSalvaIlNuovo()
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Accedi(messaggi)
+        Try
+            Premi(principale, "ToolStripMenuItem37")
+            Dim nuovo As Form = Modulo("InsMagazzino")
+            Casella(nuovo, "TextBox1").Text = "Centrale"
+            Casella(nuovo, "TextBox2").Text = "Firenze"
+            Casella(nuovo, "TextBox12").Text = New String("a"c, 300)
+            CType(Casella(nuovo, "Button1"), Button).PerformClick()
+            Assert.AreEqual({"Il nuovo magazzino è stato salvato."}, messaggi.ToArray())
+            Assert.AreEqual("", Casella(nuovo, "TextBox1").Text)
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual("Centrale|Firenze|250|50", Sqlite("Database.mdb", "SELECT Nome,Citta,length(Nota1),length(Nota2) FROM Magazzino"))
+    End Sub
+
+    ' On MariaDB, Carico Semplice with no warehouse offers to insert one: answered Yes, zInsMagazzino
+    ' opens and saves it, and the load lists it once Aggiorna is ticked.
+    <Test>
+    Public Sub CaricoSempliceSenzaMagazziniInserisceIlPrimoSuMySql()
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = AccediSu(messaggi, True)
+        Try
+            Premi(principale, "ToolStripMenuItem1")
+            Assert.AreEqual({"Prima di poter caricare la merce" & vbCr & "bisogna inserire almeno un magazzino.", "Si desidera inserire ora un magazzino?"}, messaggi.ToArray())
+            Dim nuovo As Form = Modulo("zInsMagazzino")
+            Attendi(Function() nuovo.Visible)
+            Casella(nuovo, "TextBox1").Text = "Centrale"
+            CType(Casella(nuovo, "Button1"), Button).PerformClick()
+            Dim carico As Form = Modulo("zCaricoMerce")
+            CType(Casella(carico, "CheckBox1"), CheckBox).Checked = True
+            Assert.AreEqual("Centrale", CType(Casella(carico, "ComboBox1"), ComboBox).Text)
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual("Centrale", MySqlLeggi("SELECT Nome FROM Magazzino"))
+    End Sub
+
     ' Two warehouses and two items, with their Materiale rows and a load each into Centrale.
     Private Const DueMerci As String =
         "INSERT INTO Magazzino (ID,Nome) VALUES (1,'Centrale'),(2,'Vetrina');" &

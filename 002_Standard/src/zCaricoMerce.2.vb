@@ -491,11 +491,11 @@ Label1:
             ComboBox1.Text = "Nessun magazzino"
             MsgBox("Prima di poter caricare la merce" & Chr(13) & "bisogna inserire almeno un magazzino.", vbInformation)
             chiudi = 1
-            ' With no warehouse, the user can open InsMagazzino while this form is minimized.
+            ' With no warehouse, the user can open zInsMagazzino while this form is minimized.
             ' Declining disables barcode entry.
             If MsgBox("Si desidera inserire ora un magazzino?", vbYesNo) = vbYes Then
-                InsMagazzino.MdiParent = Principale
-                InsMagazzino.Show()
+                zInsMagazzino.MdiParent = Principale
+                zInsMagazzino.Show()
                 Me.WindowState = FormWindowState.Minimized
             Else
                 TextBox1.Enabled = False
