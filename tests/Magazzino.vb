@@ -391,6 +391,36 @@ Public Class Magazzino
         Assert.AreEqual("Centrale", MySqlLeggi("SELECT Nome FROM Magazzino"))
     End Sub
 
+    ' Merce&Magazzini > Magazzino > Modifica Magazzino: the second warehouse picked, its town changed
+    ' and saved, answered Yes.
+    <Test>
+    Public Sub ModificaMagazzinoSalvaLeModifiche()
+        ModificaMagazzino(False)
+    End Sub
+
+    <Test>
+    Public Sub ModificaMagazzinoSalvaLeModificheSuMySql()
+        ModificaMagazzino(True)
+    End Sub
+
+    Private Shared Sub ModificaMagazzino(ByVal remota As Boolean)
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = AccediSu(messaggi, remota)
+        Try
+            Esegui(remota, "INSERT INTO Magazzino (Nome,Citta) VALUES ('Centrale','Firenze'),('Vetrina','Prato')")
+            Premi(principale, "ToolStripMenuItem38")
+            Dim modifica As Form = Modulo(If(remota, "zModMagazzino", "ModMagazzino"))
+            CType(Casella(modifica, "ComboBox1"), ComboBox).SelectedIndex = 1
+            Assert.AreEqual("Vetrina|Prato", Casella(modifica, "TextBox1").Text & "|" & Casella(modifica, "TextBox2").Text)
+            Casella(modifica, "TextBox2").Text = "Pistoia"
+            CType(Casella(modifica, "Button1"), Button).PerformClick()
+            Assert.AreEqual({"Salvare le modifiche del magazzino Vetrina?", "Il nuovo magazzino è stato salvato."}, messaggi.ToArray())
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual("Centrale|Firenze" & vbLf & "Vetrina|Pistoia", Leggi(remota, "SELECT Nome,Citta FROM Magazzino ORDER BY ID"))
+    End Sub
+
     ' Two warehouses and two items, with their Materiale rows and a load each into Centrale.
     Private Const DueMerci As String =
         "INSERT INTO Magazzino (ID,Nome) VALUES (1,'Centrale'),(2,'Vetrina');" &
