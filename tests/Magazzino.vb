@@ -421,6 +421,37 @@ Public Class Magazzino
         Assert.AreEqual("Centrale|Firenze" & vbLf & "Vetrina|Pistoia", Leggi(remota, "SELECT Nome,Citta FROM Magazzino ORDER BY ID"))
     End Sub
 
+    ' Merce&Magazzini > Magazzino > Cancella Magazzino: a warehouse with goods in stock is refused,
+    ' the empty one deleted, answered Yes.
+    <Test>
+    Public Sub CancellaMagazzinoSoloSeVuoto()
+        CancellaMagazzino(False)
+    End Sub
+
+    <Test>
+    Public Sub CancellaMagazzinoSoloSeVuotoSuMySql()
+        CancellaMagazzino(True)
+    End Sub
+
+    Private Shared Sub CancellaMagazzino(ByVal remota As Boolean)
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = AccediSu(messaggi, remota)
+        Try
+            Esegui(remota, DueMerci)
+            Premi(principale, "ToolStripMenuItem39")
+            Dim elimina As Form = Modulo(If(remota, "zDelMagazzino", "DelMagazzino"))
+            Dim magazzini As ComboBox = Casella(elimina, "ComboBox1")
+            For Each nome As String In {"Centrale", "Vetrina"}
+                magazzini.SelectedIndex = magazzini.Items.IndexOf(nome)
+                CType(Casella(elimina, "Button1"), Button).PerformClick()
+            Next
+            Assert.AreEqual({"Impossibile eliminare il magazzino" & vbCr & "E' necessario svuotare il magazzino prima di poterlo eliminare", "Eliminare il magazzino Vetrina?", "Il magazzino è stato eliminato!"}, messaggi.ToArray())
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual("Centrale", Leggi(remota, "SELECT Nome FROM Magazzino"))
+    End Sub
+
     ' Two warehouses and two items, with their Materiale rows and a load each into Centrale.
     Private Const DueMerci As String =
         "INSERT INTO Magazzino (ID,Nome) VALUES (1,'Centrale'),(2,'Vetrina');" &
