@@ -452,8 +452,76 @@ Public Class Magazzino
         Assert.AreEqual("Centrale", Leggi(remota, "SELECT Nome FROM Magazzino"))
     End Sub
 
+    ' Merce&Magazzini > Magazzino > Inventario: the stock of Centrale after two pieces moved out and
+    ' one unloaded, listed, then written to an Excel sheet beside the program (the question to open
+    ' it answered No). The module check refuses the item on a fresh install, as for the goods load;
+    ' the test begins behind it.
+    <Test>
+    Public Sub InventarioElencaEScriveIlFoglioExcel()
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Accedi(messaggi, DialogResult.No)
+        Dim foglio As String()
+        Try
+            Sqlite("Database.mdb", DueMerci & ";" & Spostamenti)
+            Premi(principale, "ToolStripMenuItem40")
+            StringAssert.StartsWith("Riscontrato grave errore nel Database!", messaggi.Single())
+            messaggi.Clear()
+            foglio = FoglioInventario(Apri("InventarioMagazzini"), messaggi)
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual(FoglioAtteso, foglio)
+    End Sub
+
+    ' The same on MariaDB (zInventarioMagazzini, release 1.0: the stock counted from the movements).
+    <Test>
+    Public Sub InventarioElencaEScriveIlFoglioExcelSuMySql()
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Accedi(messaggi, DialogResult.No)
+        Dim foglio As String()
+        Try
+            PassaAMySql(principale)
+            messaggi.Clear()
+            MySqlEsegui(DueMerci & ";" & Spostamenti)
+            Premi(principale, "ToolStripMenuItem40")
+            Dim inventario As Form = Modulo("zInventarioMagazzini")
+            Attendi(Function() inventario.Visible)
+            foglio = FoglioInventario(inventario, messaggi)
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual(FoglioAtteso, foglio)
+    End Sub
+
+    ' The sheet of FoglioInventario: all the titles, then the quantity, barcode and description of each item.
+    Private Shared ReadOnly FoglioAtteso As String() = {"Q.tà|Codice Barre|Cod Interno|Descrizione|Prezzo A|Cal/Mat/Trat|Ast/R.B/Cil|Linea|Cod Esterno|Prezzo V|Pon/dia/i|Colore|Tipologia|Note|Fornitore", "", "2|4006381333931|RB2140", "8|8001234567897|Astuccio"}
+
+    Private Const Spostamenti As String = "INSERT INTO Movimenti (Merce,Data,Tipologia,Quantita,Magazzino1,Magazzino2) VALUES (1,'2026-01-11','SPOSTAMENTO',2,1,2),(1,'2026-01-12','SCARICO',1,1,1)"
+
+    ' Centrale picked and listed with only the barcode of the optional columns ticked, then
+    ' Esporta Excel: the rows of the sheet it writes, their cells joined by |.
+    Private Shared Function FoglioInventario(ByVal inventario As Form, ByVal messaggi As List(Of String)) As String()
+        For Each colonna As CheckBox In CType(Casella(inventario, "GroupBox3"), GroupBox).Controls
+            colonna.Checked = colonna.Name = "CheckBox4"
+        Next
+        Dim magazzini As ComboBox = Casella(inventario, "ComboBox1")
+        magazzini.SelectedIndex = magazzini.Items.IndexOf("Centrale")
+        CType(Casella(inventario, "Button1"), Button).PerformClick()
+        Assert.AreEqual("10 elementi trovati - Divisi in 2 tipologie", Casella(inventario, "Label15").Text)
+        For Each vecchio As String In Directory.GetFiles(Application.StartupPath, "Inventario_*.xls")
+            File.Delete(vecchio)
+        Next
+        CType(Casella(inventario, "Button10"), Button).PerformClick()
+        Dim percorso As String = Directory.GetFiles(Application.StartupPath, "Inventario_*.xls").Single()
+        StringAssert.EndsWith("Aprire il file?", messaggi.Last())
+        Using flusso As FileStream = File.OpenRead(percorso)
+            Dim foglio = New NPOI.HSSF.UserModel.HSSFWorkbook(flusso).GetSheetAt(0)
+            Return Enumerable.Range(1, foglio.LastRowNum).Select(Function(r) If(foglio.GetRow(r) Is Nothing, "", String.Join("|", foglio.GetRow(r).Cells.Select(Function(c) c.ToString())))).ToArray()
+        End Using
+    End Function
+
     ' Two warehouses and two items, with their Materiale rows and a load each into Centrale.
-    Private Const DueMerci As String =
+    Friend Const DueMerci As String =
         "INSERT INTO Magazzino (ID,Nome) VALUES (1,'Centrale'),(2,'Vetrina');" &
         "INSERT INTO Merce (ID,CODBAR,CODINT,Campo1,Campo2,Campo7) VALUES (1,'4006381333931','RB1','RB2140',60,130),(2,'8001234567897','AS1','Astuccio',1,5);" &
         "INSERT INTO Materiale (Nome,CodInterno,PrezzoV,PrezzoA,Merce,IVAConsigliata) VALUES ('RB2140','RB1',130,60,1,'22'),('Astuccio','AS1',5,1,2,'22');" &
@@ -541,7 +609,7 @@ Public Class Magazzino
         Return pdf
     End Function
 
-    Private Shared Sub MySqlEsegui(ByVal sql As String)
+    Friend Shared Sub MySqlEsegui(ByVal sql As String)
         Using cn As New MySqlConnection(Server)
             cn.Open()
             Call New MySqlCommand(sql, cn).ExecuteNonQuery()

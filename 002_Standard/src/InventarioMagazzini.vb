@@ -591,4 +591,144 @@ Partial Public Class InventarioMagazzini
         If objConnection.State = ConnectionState.Closed Then objConnection.Open()
 
     End Sub
+
+    ''' <summary>
+    ''' Warehouse IDs in the order of ComboBox1's items; "Tutti", after them, has none.
+    ''' </summary>
+    Dim MAGAZZINO() As Integer
+
+    Private Sub InventarioMagazzini_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        On Error GoTo Errore
+        Dim magazzini As DataTable = LeggiRighe(objConnection, "SELECT ID,Nome FROM Magazzino ORDER BY Nome")
+        ReDim MAGAZZINO(magazzini.Rows.Count)
+        For i As Integer = 0 To magazzini.Rows.Count - 1
+            ComboBox1.Items.Add(magazzini.Rows(i)(1))
+            MAGAZZINO(i) = magazzini.Rows(i)(0)
+        Next
+        ComboBox1.Items.Add("Tutti")
+        ComboBox1.SelectedIndex = ComboBox1.Items.Count - 1
+Errore:
+        If Err.Number <> 0 Then SegnalaErrore(Me.Name)
+    End Sub
+
+    ''' <summary>
+    ''' Lists the stock of every item with movements up to the date picked: in one warehouse its loads
+    ''' and the moves into it less its unloads and the moves out of it; in "Tutti", loads less unloads.
+    ''' The grid's columns are those zInventarioMagazzini fills, shown as their boxes are ticked.
+    ''' </summary>
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+        On Error GoTo Errore
+        DataGridView1.Rows.Clear()
+        Dim giacenze As DataTable
+        If ComboBox1.Text = "Tutti" Then
+            giacenze = LeggiRighe(objConnection, "SELECT Merce,SUM(IIf(Tipologia='CARICO',Quantita,0))-SUM(IIf(Tipologia='SCARICO',Quantita,0)) FROM Movimenti WHERE Data<=@p0 GROUP BY Merce", DateTimePicker1.Value.Date)
+        Else
+            Dim m As Integer = MAGAZZINO(ComboBox1.SelectedIndex)
+            giacenze = LeggiRighe(objConnection, "SELECT Merce,SUM(IIf(Tipologia<>'SCARICO' AND Magazzino2=@p0,Quantita,0))-SUM(IIf((Tipologia='SCARICO' AND Magazzino2=@p1) OR (Tipologia='SPOSTAMENTO' AND Magazzino1=@p2),Quantita,0)) FROM Movimenti WHERE Data<=@p3 GROUP BY Merce", m, m, m, DateTimePicker1.Value.Date)
+        End If
+        Dim totale As Double = 0
+        For Each giacenza As DataRow In giacenze.Rows
+            Dim merce As DataTable = LeggiRighe(objConnection, "SELECT * FROM Merce WHERE ID=@p0", giacenza(0))
+            If merce.Rows.Count = 1 Then
+                Dim m As DataRow = merce.Rows(0)
+                DataGridView1.Rows.Add(m(0), giacenza(1), m(1), m(2), m(3), m(4), m(5), m(6), m(7), m(8), m(9), m(10), m(11), m(12), m(13).ToString & m(14).ToString & m(15).ToString & m(16).ToString, m(17))
+                totale += giacenza(1)
+            End If
+        Next
+        Label15.Text = totale & " elementi trovati - Divisi in " & DataGridView1.Rows.Count & " tipologie"
+        For c As Integer = 1 To 14
+            If Caselle()(c) IsNot Nothing Then DataGridView1.Columns(c + 1).Visible = Caselle()(c).Checked
+        Next
+Errore:
+        If Err.Number <> 0 Then SegnalaErrore(Me.Name)
+    End Sub
+
+    Private Sub Button7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button7.Click
+        ' Stampa Anteprima Temporanea, paged as zInventarioMagazzini pages it.
+        SAllert = 0
+        NumeroRighe = DataGridView1.Rows.Count
+        NumPagine = If(NumeroRighe = 0, 1, Int(1 + (NumeroRighe / SRighe - 0.01)))
+        PrintPreviewDialog1 = New System.Windows.Forms.PrintPreviewDialog
+        PrintPreviewDialog1.Document = PrintDocument1
+        If Principale.TextBox8.Text <> "" Then
+            PrintPreviewDialog1.Document.PrinterSettings.PrinterName = Principale.TextBox8.Text
+        End If
+        PrintPreviewDialog1.ShowDialog()
+    End Sub
+
+    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
+        Dim dialogo As New PrintDialog()
+        If Principale.TextBox8.Text <> "" Then dialogo.PrinterSettings.PrinterName = Principale.TextBox8.Text
+        dialogo.ShowDialog()
+        Principale.TextBox8.Text = dialogo.PrinterSettings.PrinterName
+    End Sub
+
+    ''' <summary>
+    ''' The box of each column of the sheet after the quantity (Nothing: always there), as the print
+    ''' reads them: Cod. Esterno and Fornitore both follow CheckBox7.
+    ''' </summary>
+    Private Function Caselle() As CheckBox()
+        Return {Nothing, CheckBox4, CheckBox5, Nothing, CheckBox2, CheckBox9, CheckBox10, CheckBox11, CheckBox7, CheckBox3, CheckBox12, CheckBox13, CheckBox14, CheckBox6, CheckBox7}
+    End Function
+
+    ''' <summary>
+    ''' The list written to an Excel sheet beside the program (Inventario_yyyyMMddHHmmss.xls) as
+    ''' zInventarioMagazzini writes it: the shop's data on top when Stampa intestazione is ticked, the
+    ''' titles, the rows (the ticked columns; codes as text, prices in €), the price totals.
+    ''' </summary>
+    Private Sub Button10_Click(ByVal sender As System.Object, ByVal e As EventArgs) Handles Button10.Click
+        If DataGridView1.RowCount = 0 Then
+            MsgBox("L'elenco è vuoto!", MsgBoxStyle.Exclamation)
+            Exit Sub
+        End If
+        Try
+            Dim ExcelApp As New Microsoft.Office.Interop.Excel.Application
+            Dim ExcelBook As Microsoft.Office.Interop.Excel.Workbook = ExcelApp.Workbooks.Add
+            Dim ExcelSheet As Microsoft.Office.Interop.Excel.Worksheet = ExcelBook.ActiveSheet
+            Dim riga As Integer = 2
+            Dim dati As DataTable = LeggiRighe(objConnection, "SELECT * FROM DatiFatture")
+            If CheckBox1.Checked And dati.Rows.Count > 0 Then
+                ExcelSheet.Cells(2, 2) = dati.Rows(0)(1).ToString
+                ExcelSheet.Cells(3, 2) = "Data " & DateTimePicker1.Value.ToShortDateString
+                ExcelSheet.Cells(4, 2) = "Via " & dati.Rows(0)(2).ToString & "N° " & dati.Rows(0)(3).ToString
+                ExcelSheet.Cells(5, 2) = dati.Rows(0)(5).ToString & dati.Rows(0)(4).ToString
+                ExcelSheet.Cells(6, 2) = "P.iva: " & dati.Rows(0)(7).ToString
+                riga = 7
+            End If
+            Dim titoli As String() = {"Q.tà", "Codice Barre", "Cod Interno", "Descrizione", "Prezzo A", "Cal/Mat/Trat", "Ast/R.B/Cil", "Linea", "Cod Esterno", "Prezzo V", "Pon/dia/i", "Colore", "Tipologia", "Note", "Fornitore"}
+            Dim prima As String() = {"", "'", "'", "", "€ ", "", "", "", "'", "€ ", "", "", "", "", ""}
+            Dim righe As Integer = DataGridView1.RowCount
+            For c As Integer = 0 To 14
+                ExcelSheet.Cells(riga, c + 1) = titoli(c)
+                If Caselle()(c) Is Nothing OrElse Caselle()(c).Checked Then
+                    For r As Integer = 0 To righe - 1
+                        Dim valore As Object = DataGridView1.Item(c + 1, r).Value
+                        ExcelSheet.Cells(riga + 2 + r, c + 1) = If(prima(c) = "", valore, prima(c) & valore)
+                    Next
+                    If prima(c) = "€ " Then
+                        ExcelSheet.Cells(riga + righe + 3, c + 1) = "Tot"
+                        ExcelSheet.Cells(riga + righe + 4, c + 1) = "€ " & Enumerable.Range(0, righe).Sum(Function(r) Val(DataGridView1.Item(c + 1, r).Value) * DataGridView1.Item(1, r).Value)
+                    End If
+                End If
+            Next
+            ExcelApp.Columns.AutoFit()
+            Dim nome As String = "Inventario_" & Now.ToString("yyyyMMddHHmmss") & ".xls"
+            ExcelBook.SaveAs(Application.StartupPath & "\" & nome)
+            ExcelApp.Quit()
+            If MsgBox("Il file " & nome & " è stato salvato" & vbCrLf & "Aprire il file?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
+                Process.Start(Application.StartupPath & "\" & nome, "open")
+            End If
+        Catch ex As Exception
+            MsgBox("Impossibile accedere alle funzioni Excel di Office.", MsgBoxStyle.Exclamation)
+        End Try
+    End Sub
+
+    Private Sub ComboBox1_KeyPress(ByVal sender As Object, ByVal e As KeyPressEventArgs) Handles ComboBox1.KeyPress
+        e.Handled = True
+    End Sub
+
+    Private Sub DateTimePicker1_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles DateTimePicker1.ValueChanged
+        ' Future dates are pulled back to today.
+        If DateTimePicker1.Value > Date.Today Then DateTimePicker1.Value = Date.Today
+    End Sub
 End Class

@@ -23,7 +23,7 @@ Partial Public Class zInventarioMagazzini
     Friend WithEvents Button3 As System.Windows.Forms.Button
     Friend WithEvents Button4 As System.Windows.Forms.Button
 
-    Private Sub DateTimePicker1_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub DateTimePicker1_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles DateTimePicker1.ValueChanged
         ' Future dates are pulled back to today. Earlier dates are kept.
         If DateTimePicker1.Value > Date.Today Then
             DateTimePicker1.Value = Date.Today
@@ -117,7 +117,8 @@ Partial Public Class zInventarioMagazzini
 
     End Sub
 
-    Private Sub InventarioMagazzini_Shown(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub InventarioMagazzini_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
+        riempicombomagazzini()
         ' The marker must be read before the buttons are chosen. Button4 (upgrade) shows in 1.0
         ' mode and Button3 (downgrade) in 2.0 mode.
         Call controllo2_0()
@@ -459,7 +460,7 @@ Partial Public Class zInventarioMagazzini
 
     End Sub
 
-    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
 
         PrintDialog1 = New PrintDialog()
         If Principale.TextBox8.Text <> "" Then

@@ -17,7 +17,7 @@ Partial Public Class zInventarioMagazzini
         Dim minuto As String
         Dim secondo As String
         Dim RigaProgressiva As Integer = 0
-        Dim PrimaColonnaProgressiva As Integer = 0
+        Dim PrimaColonnaProgressiva As Integer = 2
 
         Dim n As Integer
 
