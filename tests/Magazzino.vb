@@ -520,6 +520,40 @@ Public Class Magazzino
         End Using
     End Function
 
+    ' Merce&Magazzini > Magazzino > Verifica Inventario: a control list made for the base list that
+    ' the inventory left (5 RB2140, 8 Astuccio), the two codes scanned with the quantities counted
+    ' (5 and 6), and the comparison shows the two Astuccio missing.
+    <Test>
+    Public Sub VerificaInventarioConfrontaIlControlloConLInventario()
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Accedi(messaggi)
+        Dim mancanti As String()
+        Try
+            Sqlite("Database.mdb", "INSERT INTO VerificaInventarioElenchi (ID,NomeElenco,DataElenco,NumeroElenco) VALUES (1,'Inv_Centrale','2026-01-31',1);" &
+                   "INSERT INTO VerificaInventarioBase (CODICE,CampoA1,CampoA3,CampoN1,IDElenco) VALUES ('1','4006381333931','RB2140',5,1),('2','8001234567897','Astuccio',8,1);" &
+                   "INSERT INTO Table20 (CODICE,CampoA1,CampoA3,CampoN1,CampoN2) VALUES ('1','4006381333931','RB2140',5,1),('2','8001234567897','Astuccio',8,1)")
+            Premi(principale, "VerificaInventarioToolStripMenuItem")
+            Dim verifica As Form = Modulo("VerificaInventario")
+            Attendi(Function() verifica.Visible)
+            Assert.AreEqual("Centrale", Casella(verifica, "TextBox1").Text)
+            Casella(verifica, "TextBox3").Text = "Scaffale"
+            CType(Casella(verifica, "Button5"), Button).PerformClick()
+            Assert.AreEqual("Scaffale", Casella(verifica, "TextBox6").Text)
+            For Each conta As String() In {New String() {"4006381333931", "5"}, New String() {"8001234567897", "6"}}
+                Casella(verifica, "TextBox4").Text = conta(0)
+                CType(Casella(verifica, "NumericUpDown1"), NumericUpDown).Value = conta(1)
+                Chiama(verifica, "PictureBox1_Click")
+            Next
+            mancanti = CType(Casella(verifica, "DataGridView3"), DataGridView).Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells(4).Value.ToString() & " " & r.Cells(1).Value.ToString()).ToArray()
+            Assert.AreEqual({"Creare l'elenco di Controllo 'Scaffale'?", "Elenco di Controllo Salvato!"}, messaggi.ToArray())
+            Assert.AreEqual("Confronto 50%", Casella(verifica, "Label24").Text)
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual({"Astuccio 2"}, mancanti)
+        Assert.AreEqual("4006381333931|RB2140|5.0" & vbLf & "8001234567897|Astuccio|6.0", Sqlite("Database.mdb", "SELECT CampoA1,CampoA3,CampoN1 FROM VerificaInventarioControllo WHERE IDElenco=1"))
+    End Sub
+
     ' Two warehouses and two items, with their Materiale rows and a load each into Centrale.
     Friend Const DueMerci As String =
         "INSERT INTO Magazzino (ID,Nome) VALUES (1,'Centrale'),(2,'Vetrina');" &

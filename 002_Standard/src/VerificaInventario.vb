@@ -39,12 +39,12 @@ Partial Public Class VerificaInventario
     Friend WithEvents PictureBox6 As System.Windows.Forms.PictureBox
 
     Dim objConnection As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Principale.TextBox5.Text & ";Persist Security Info=False")
-    Dim ElencoInventari(,) As String
-    Dim ElencoControlli(,) As String
-    Private Sub VerificaInventario_Load(sender As Object, e As EventArgs)
+    Dim ElencoInventari(,) As String = New String(,) {}
+    Dim ElencoControlli(,) As String = New String(,) {}
+    Private Sub VerificaInventario_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
     End Sub
-    Private Sub VerificaInventario_Shown(sender As Object, e As EventArgs)
+    Private Sub VerificaInventario_Shown(sender As Object, e As EventArgs) Handles MyBase.Shown
         ' Base lists are filled first. Setting ComboBox1's selection runs
         ' ComboBox1_SelectedIndexChanged before ComboBox2 has any items.
         RimepiComboElenchiInventari()
@@ -72,6 +72,7 @@ Partial Public Class VerificaInventario
             objSQL = "SELECT * FROM VerificaControlloElenchi"
             Dim objCom1 As OleDbCommand = New OleDbCommand(objSQL, objConnection)
             Dim objLeggi1 As OleDbDataReader = objCom1.ExecuteReader()
+            ReDim ElencoControlli(PrimoRead - 1, 3)
             For r As Integer = 0 To PrimoRead - 1
                 objLeggi1.Read()
                 ' A row with column 1 = "A" and column 3 = "B" shows as "A (B)". Item index r
@@ -109,6 +110,7 @@ Partial Public Class VerificaInventario
             objSQL = "SELECT * FROM VerificaInventarioElenchi"
             Dim objCom1 As OleDbCommand = New OleDbCommand(objSQL, objConnection)
             Dim objLeggi1 As OleDbDataReader = objCom1.ExecuteReader()
+            ReDim ElencoInventari(PrimoRead - 1, 3)
             For r As Integer = 0 To PrimoRead - 1
                 objLeggi1.Read()
                 ComboBox1.Items.Add(objLeggi1(1) & " (" & objLeggi1(3) & ")")
