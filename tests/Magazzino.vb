@@ -554,6 +554,39 @@ Public Class Magazzino
         Assert.AreEqual("4006381333931|RB2140|5.0" & vbLf & "8001234567897|Astuccio|6.0", Sqlite("Database.mdb", "SELECT CampoA1,CampoA3,CampoN1 FROM VerificaInventarioControllo WHERE IDElenco=1"))
     End Sub
 
+    ' Merce&Magazzini > Coda di Stampa Bar Code: the barcodes the loads queued, laid out 16 a page
+    ' and printed to PDF, then the queue emptied, answered Yes.
+    <Test>
+    Public Sub CodaDiStampaBarCodeStampaESvuota()
+        CodaDiStampa(False)
+    End Sub
+
+    <Test>
+    Public Sub CodaDiStampaBarCodeStampaESvuotaSuMySql()
+        CodaDiStampa(True)
+    End Sub
+
+    Private Shared Sub CodaDiStampa(ByVal remota As Boolean)
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = AccediSu(messaggi, remota)
+        Dim pdf As String()
+        Try
+            Esegui(remota, "INSERT INTO TabCodaCaricoCodBar (CODBAR,Modello,Colore,Prezzo,Linea) VALUES ('4006381333931','RB2140','Nero',130,'Classic'),('100000000007','Astuccio','Blu',5,'')")
+            Premi(principale, "StampaBarCodeToolStripMenuItem")
+            Dim coda As Form = Modulo("zCodaStampaCodBar")
+            Assert.AreEqual(2, CType(Casella(coda, "DataGridView1"), DataGridView).Rows.Count)
+            pdf = StampaPdf(Sub() CType(Casella(coda, "Button1"), Button).PerformClick())
+            Assert.AreEqual("4006381333931|1|1|1" & vbLf & "100000000007|1|1|2", Leggi(remota, "SELECT CODBAR,Pagina,Riga,Colonna FROM TabCodaStampaCodBar ORDER BY ID"))
+            CType(Casella(coda, "Button3"), Button).PerformClick()
+            Assert.AreEqual(0, CType(Casella(coda, "DataGridView1"), DataGridView).Rows.Count)
+            Assert.AreEqual({"Svuotare la coda di stampa?"}, messaggi.ToArray())
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual(1, pdf.Length)
+        Assert.AreEqual("0", Leggi(remota, "SELECT count(*) FROM TabCodaCaricoCodBar"))
+    End Sub
+
     ' Two warehouses and two items, with their Materiale rows and a load each into Centrale.
     Friend Const DueMerci As String =
         "INSERT INTO Magazzino (ID,Nome) VALUES (1,'Centrale'),(2,'Vetrina');" &

@@ -595,4 +595,20 @@ Partial Public Class Principale
 #End Region
 
 
+    Private Sub StampaBarCodeToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles StampaBarCodeToolStripMenuItem.Click
+        Audio("Click")
+        If controlli() = 0 Then
+            zCodaStampaCodBar.MdiParent = Me
+            zCodaStampaCodBar.Show()
+        Else
+            MsgBox("Problema al DataBase!", MsgBoxStyle.Exclamation)
+        End If
+        ReFunControlli = 0
+    End Sub
+
+    Private Sub MerceToolStripMenuItem_EnabledChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles MerceToolStripMenuItem.EnabledChanged
+        ' The hidden "M&a" menu holds the same warehouse items, so it follows the Merce menu.
+        MagazzinoToolStripMenuItem.Enabled = MerceToolStripMenuItem.Enabled
+    End Sub
+
 End Class
