@@ -220,8 +220,375 @@ Public Class Magazzino
         Assert.AreEqual("1|SCARICO|3|1", Leggi(remota, "SELECT Merce,Tipologia,Quantita,Magazzino2 FROM Movimenti WHERE Tipologia='SCARICO'").Replace(".0", ""))
     End Sub
 
+    ' Merce&Magazzini > Spostamento Merce: the goods of Centrale shown (Tutti), two pieces of the
+    ' first moved to Vetrina.
+    <Test>
+    Public Sub SpostamentoMerceTraDueMagazzini()
+        SpostamentoMerce(False)
+    End Sub
+
+    <Test>
+    Public Sub SpostamentoMerceTraDueMagazziniSuMySql()
+        SpostamentoMerce(True)
+    End Sub
+
+    Private Shared Sub SpostamentoMerce(ByVal remota As Boolean)
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = AccediSu(messaggi, remota)
+        Try
+            Esegui(remota, DueMerci)
+            Premi(principale, "SpostamentiToolStripMenuItem")
+            Dim sposta As Form = Modulo(If(remota, "zSpostaMerce", "SpostaMerce"))
+            CType(Casella(sposta, "RadioButton1"), RadioButton).Checked = True ' Tutti
+            Dim partenza As ComboBox = Casella(sposta, "ComboBox1")
+            partenza.SelectedIndex = partenza.Items.IndexOf("Centrale")
+            CType(Casella(sposta, "Button2"), Button).PerformClick()
+            Dim merci As DataGridView = Casella(sposta, "DataGridView1")
+            Assert.AreEqual(2, merci.Rows.Count)
+            merci.CurrentCell = merci.Rows(0).Cells(1)
+            sposta.GetType().GetMethod("DataGridView1_CellContentClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(sposta, {merci, New DataGridViewCellEventArgs(1, 0)})
+            Dim arrivo As ComboBox = Casella(sposta, "ComboBox2")
+            arrivo.SelectedIndex = arrivo.Items.IndexOf("Vetrina")
+            Casella(sposta, "TextBox2").Text = "2"
+            CType(Casella(sposta, "Button1"), Button).PerformClick()
+            Assert.AreEqual({"La merce è stata spostata."}, messaggi.ToArray())
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual("1|SPOSTAMENTO|2|1|2", Leggi(remota, "SELECT Merce,Tipologia,Quantita,Magazzino1,Magazzino2 FROM Movimenti WHERE Tipologia='SPOSTAMENTO'").Replace(".0", ""))
+    End Sub
+
+    ' Merce&Magazzini > Ricerca Merce: a piece of the description lists the matching goods; the one
+    ' picked shows its data and its stock in each warehouse.
+    <Test>
+    Public Sub RicercaMerceMostraDatiEGiacenze()
+        RicercaMerce(False)
+    End Sub
+
+    <Test>
+    Public Sub RicercaMerceMostraDatiEGiacenzeSuMySql()
+        RicercaMerce(True)
+    End Sub
+
+    Private Shared Sub RicercaMerce(ByVal remota As Boolean)
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = AccediSu(messaggi, remota)
+        Try
+            Esegui(remota, DueMerci & ";INSERT INTO Movimenti (Merce,Data,Tipologia,Quantita,Magazzino1,Magazzino2) VALUES (1,'2026-01-11','SPOSTAMENTO',2,1,2)")
+            Premi(principale, "RicercaToolStripMenuItem")
+            Dim ricerca As Form = Modulo(If(remota, "zRicercaMerce", "RicercaMerce"))
+            Casella(ricerca, "TextBox14").Text = "RB"
+            Dim descrizioni As ComboBox = Casella(ricerca, "ComboBox2")
+            Assert.AreEqual({"RB2140"}, descrizioni.Items.Cast(Of Object).Select(Function(d) d.ToString()).ToArray())
+            descrizioni.SelectedIndex = 0
+            Dim giacenze As DataGridView = Casella(ricerca, "DataGridView1")
+            Assert.AreEqual("RB2140|130", Casella(ricerca, "TextBox3").Text & "|" & Casella(ricerca, "TextBox9").Text)
+            Assert.AreEqual({"Centrale 3", "Vetrina 2"}, giacenze.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells(2).Value.ToString().Split(" "c)(0) & " " & r.Cells(1).Value.ToString()).ToArray())
+            Assert.AreEqual(0, messaggi.Count, String.Join(" / ", messaggi))
+        Finally
+            Esci(principale)
+        End Try
+    End Sub
+
+    ' Merce&Magazzini > Storico Merce: the movements of an item found by its barcode, one line each.
+    <Test>
+    Public Sub StoricoMerceElencaIMovimenti()
+        StoricoMerce(False)
+    End Sub
+
+    <Test>
+    Public Sub StoricoMerceElencaIMovimentiSuMySql()
+        StoricoMerce(True)
+    End Sub
+
+    Private Shared Sub StoricoMerce(ByVal remota As Boolean)
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = AccediSu(messaggi, remota)
+        Dim righe As String()
+        Try
+            Esegui(remota, DueMerci & ";INSERT INTO Movimenti (Merce,Data,Tipologia,Quantita,Magazzino1,Magazzino2) VALUES (1,'2026-01-11','SPOSTAMENTO',2,1,2),(1,'2026-01-12','SCARICO',1,2,2)")
+            Premi(principale, "StoricoMerceToolStripMenuItem")
+            Dim storico As Form = Modulo(If(remota, "zStoricoMerce", "StoricoMerce"))
+            Casella(storico, "TextBox1").Text = "4006381333931"
+            CType(Casella(storico, "Button1"), Button).PerformClick()
+            righe = CType(Casella(storico, "DataGridView1"), DataGridView).Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells(2).Value.ToString()).ToArray()
+            Assert.AreEqual(0, messaggi.Count, String.Join(" / ", messaggi))
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual({"Effettuato CARICO di n°5 ''RB2140'' nel magazzino CENTRALE",
+                         "Effettuato SPOSTAMENTO di n°2 ''RB2140'' dal magazzino CENTRALE al magazzino VETRINA",
+                         "Effettuato SCARICO di n°1 ''RB2140'' dal magazzino VETRINA"}, righe.Select(Function(r) r.Replace(".0 ", " ")).ToArray())
+    End Sub
+
+    ' Merce&Magazzini > Statistiche Merce (the Access files only): per supplier, the goods loaded at
+    ' their purchase price and unloaded at their sale price over the days picked, and the totals.
+    <Test>
+    Public Sub StatisticheMerceDeiFornitori()
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Accedi(messaggi)
+        Dim fornitori As String()
+        Dim totali As String
+        Try
+            Sqlite("Database.mdb", "INSERT INTO Fornitori (ID,RagioneSociale) VALUES (1,'Lenti Srl'),(2,'Montature Spa');" & DueMerci &
+                   ";UPDATE Merce SET FornitoreID=ID;UPDATE Movimenti SET Data=date('now');INSERT INTO Movimenti (Merce,Data,Tipologia,Quantita,Magazzino1,Magazzino2) VALUES (1,date('now'),'SCARICO',2,1,1)")
+            Premi(principale, "StatisticheMerceToolStripMenuItem")
+            Dim statistiche As Form = Modulo("StatisticheMerce")
+            CType(Casella(statistiche, "CheckBox1"), CheckBox).Checked = True
+            CType(Casella(statistiche, "CheckBox2"), CheckBox).Checked = True
+            CType(Casella(statistiche, "DateTimePicker1"), DateTimePicker).Value = Date.Today.AddDays(-7)
+            CType(Casella(statistiche, "Button1"), Button).PerformClick()
+            fornitori = CType(Casella(statistiche, "DataGridView1"), DataGridView).Rows.Cast(Of DataGridViewRow).Select(Function(r) String.Join("|", Enumerable.Range(1, 7).Select(Function(c) r.Cells(c).Value))).ToArray()
+            totali = String.Join("|", {"TextBox1", "TextBox2", "TextBox3"}.Select(Function(n) Casella(statistiche, n).Text))
+            Assert.AreEqual(0, messaggi.Count, String.Join(" / ", messaggi))
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual({"Lenti Srl|5|300|2|260|3|-40", "Montature Spa|8|8|0|0,00|8|-8"}, fornitori)
+        Assert.AreEqual("308|260|-48", totali)
+    End Sub
+
+    ' Merce&Magazzini > Magazzino > Inserisci Magazzino: a warehouse with its town and a note longer
+    ' than one column, saved.
+    <Test>
+    Public Sub InserisciMagazzinoSalvaIlNuovo()
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Accedi(messaggi)
+        Try
+            Premi(principale, "ToolStripMenuItem37")
+            Dim nuovo As Form = Modulo("InsMagazzino")
+            Casella(nuovo, "TextBox1").Text = "Centrale"
+            Casella(nuovo, "TextBox2").Text = "Firenze"
+            Casella(nuovo, "TextBox12").Text = New String("a"c, 300)
+            CType(Casella(nuovo, "Button1"), Button).PerformClick()
+            Assert.AreEqual({"Il nuovo magazzino è stato salvato."}, messaggi.ToArray())
+            Assert.AreEqual("", Casella(nuovo, "TextBox1").Text)
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual("Centrale|Firenze|250|50", Sqlite("Database.mdb", "SELECT Nome,Citta,length(Nota1),length(Nota2) FROM Magazzino"))
+    End Sub
+
+    ' On MariaDB, Carico Semplice with no warehouse offers to insert one: answered Yes, zInsMagazzino
+    ' opens and saves it, and the load lists it once Aggiorna is ticked.
+    <Test>
+    Public Sub CaricoSempliceSenzaMagazziniInserisceIlPrimoSuMySql()
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = AccediSu(messaggi, True)
+        Try
+            Premi(principale, "ToolStripMenuItem1")
+            Assert.AreEqual({"Prima di poter caricare la merce" & vbCr & "bisogna inserire almeno un magazzino.", "Si desidera inserire ora un magazzino?"}, messaggi.ToArray())
+            Dim nuovo As Form = Modulo("zInsMagazzino")
+            Attendi(Function() nuovo.Visible)
+            Casella(nuovo, "TextBox1").Text = "Centrale"
+            CType(Casella(nuovo, "Button1"), Button).PerformClick()
+            Dim carico As Form = Modulo("zCaricoMerce")
+            CType(Casella(carico, "CheckBox1"), CheckBox).Checked = True
+            Assert.AreEqual("Centrale", CType(Casella(carico, "ComboBox1"), ComboBox).Text)
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual("Centrale", MySqlLeggi("SELECT Nome FROM Magazzino"))
+    End Sub
+
+    ' Merce&Magazzini > Magazzino > Modifica Magazzino: the second warehouse picked, its town changed
+    ' and saved, answered Yes.
+    <Test>
+    Public Sub ModificaMagazzinoSalvaLeModifiche()
+        ModificaMagazzino(False)
+    End Sub
+
+    <Test>
+    Public Sub ModificaMagazzinoSalvaLeModificheSuMySql()
+        ModificaMagazzino(True)
+    End Sub
+
+    Private Shared Sub ModificaMagazzino(ByVal remota As Boolean)
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = AccediSu(messaggi, remota)
+        Try
+            Esegui(remota, "INSERT INTO Magazzino (Nome,Citta) VALUES ('Centrale','Firenze'),('Vetrina','Prato')")
+            Premi(principale, "ToolStripMenuItem38")
+            Dim modifica As Form = Modulo(If(remota, "zModMagazzino", "ModMagazzino"))
+            CType(Casella(modifica, "ComboBox1"), ComboBox).SelectedIndex = 1
+            Assert.AreEqual("Vetrina|Prato", Casella(modifica, "TextBox1").Text & "|" & Casella(modifica, "TextBox2").Text)
+            Casella(modifica, "TextBox2").Text = "Pistoia"
+            CType(Casella(modifica, "Button1"), Button).PerformClick()
+            Assert.AreEqual({"Salvare le modifiche del magazzino Vetrina?", "Il nuovo magazzino è stato salvato."}, messaggi.ToArray())
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual("Centrale|Firenze" & vbLf & "Vetrina|Pistoia", Leggi(remota, "SELECT Nome,Citta FROM Magazzino ORDER BY ID"))
+    End Sub
+
+    ' Merce&Magazzini > Magazzino > Cancella Magazzino: a warehouse with goods in stock is refused,
+    ' the empty one deleted, answered Yes.
+    <Test>
+    Public Sub CancellaMagazzinoSoloSeVuoto()
+        CancellaMagazzino(False)
+    End Sub
+
+    <Test>
+    Public Sub CancellaMagazzinoSoloSeVuotoSuMySql()
+        CancellaMagazzino(True)
+    End Sub
+
+    Private Shared Sub CancellaMagazzino(ByVal remota As Boolean)
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = AccediSu(messaggi, remota)
+        Try
+            Esegui(remota, DueMerci)
+            Premi(principale, "ToolStripMenuItem39")
+            Dim elimina As Form = Modulo(If(remota, "zDelMagazzino", "DelMagazzino"))
+            Dim magazzini As ComboBox = Casella(elimina, "ComboBox1")
+            For Each nome As String In {"Centrale", "Vetrina"}
+                magazzini.SelectedIndex = magazzini.Items.IndexOf(nome)
+                CType(Casella(elimina, "Button1"), Button).PerformClick()
+            Next
+            Assert.AreEqual({"Impossibile eliminare il magazzino" & vbCr & "E' necessario svuotare il magazzino prima di poterlo eliminare", "Eliminare il magazzino Vetrina?", "Il magazzino è stato eliminato!"}, messaggi.ToArray())
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual("Centrale", Leggi(remota, "SELECT Nome FROM Magazzino"))
+    End Sub
+
+    ' Merce&Magazzini > Magazzino > Inventario: the stock of Centrale after two pieces moved out and
+    ' one unloaded, listed, then written to an Excel sheet beside the program (the question to open
+    ' it answered No). The module check refuses the item on a fresh install, as for the goods load;
+    ' the test begins behind it.
+    <Test>
+    Public Sub InventarioElencaEScriveIlFoglioExcel()
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Accedi(messaggi, DialogResult.No)
+        Dim foglio As String()
+        Try
+            Sqlite("Database.mdb", DueMerci & ";" & Spostamenti)
+            Premi(principale, "ToolStripMenuItem40")
+            StringAssert.StartsWith("Riscontrato grave errore nel Database!", messaggi.Single())
+            messaggi.Clear()
+            foglio = FoglioInventario(Apri("InventarioMagazzini"), messaggi)
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual(FoglioAtteso, foglio)
+    End Sub
+
+    ' The same on MariaDB (zInventarioMagazzini, release 1.0: the stock counted from the movements).
+    <Test>
+    Public Sub InventarioElencaEScriveIlFoglioExcelSuMySql()
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Accedi(messaggi, DialogResult.No)
+        Dim foglio As String()
+        Try
+            PassaAMySql(principale)
+            messaggi.Clear()
+            MySqlEsegui(DueMerci & ";" & Spostamenti)
+            Premi(principale, "ToolStripMenuItem40")
+            Dim inventario As Form = Modulo("zInventarioMagazzini")
+            Attendi(Function() inventario.Visible)
+            foglio = FoglioInventario(inventario, messaggi)
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual(FoglioAtteso, foglio)
+    End Sub
+
+    ' The sheet of FoglioInventario: all the titles, then the quantity, barcode and description of each item.
+    Private Shared ReadOnly FoglioAtteso As String() = {"Q.tà|Codice Barre|Cod Interno|Descrizione|Prezzo A|Cal/Mat/Trat|Ast/R.B/Cil|Linea|Cod Esterno|Prezzo V|Pon/dia/i|Colore|Tipologia|Note|Fornitore", "", "2|4006381333931|RB2140", "8|8001234567897|Astuccio"}
+
+    Private Const Spostamenti As String = "INSERT INTO Movimenti (Merce,Data,Tipologia,Quantita,Magazzino1,Magazzino2) VALUES (1,'2026-01-11','SPOSTAMENTO',2,1,2),(1,'2026-01-12','SCARICO',1,1,1)"
+
+    ' Centrale picked and listed with only the barcode of the optional columns ticked, then
+    ' Esporta Excel: the rows of the sheet it writes, their cells joined by |.
+    Private Shared Function FoglioInventario(ByVal inventario As Form, ByVal messaggi As List(Of String)) As String()
+        For Each colonna As CheckBox In CType(Casella(inventario, "GroupBox3"), GroupBox).Controls
+            colonna.Checked = colonna.Name = "CheckBox4"
+        Next
+        Dim magazzini As ComboBox = Casella(inventario, "ComboBox1")
+        magazzini.SelectedIndex = magazzini.Items.IndexOf("Centrale")
+        CType(Casella(inventario, "Button1"), Button).PerformClick()
+        Assert.AreEqual("10 elementi trovati - Divisi in 2 tipologie", Casella(inventario, "Label15").Text)
+        For Each vecchio As String In Directory.GetFiles(Application.StartupPath, "Inventario_*.xls")
+            File.Delete(vecchio)
+        Next
+        CType(Casella(inventario, "Button10"), Button).PerformClick()
+        Dim percorso As String = Directory.GetFiles(Application.StartupPath, "Inventario_*.xls").Single()
+        StringAssert.EndsWith("Aprire il file?", messaggi.Last())
+        Using flusso As FileStream = File.OpenRead(percorso)
+            Dim foglio = New NPOI.HSSF.UserModel.HSSFWorkbook(flusso).GetSheetAt(0)
+            Return Enumerable.Range(1, foglio.LastRowNum).Select(Function(r) If(foglio.GetRow(r) Is Nothing, "", String.Join("|", foglio.GetRow(r).Cells.Select(Function(c) c.ToString())))).ToArray()
+        End Using
+    End Function
+
+    ' Merce&Magazzini > Magazzino > Verifica Inventario: a control list made for the base list that
+    ' the inventory left (5 RB2140, 8 Astuccio), the two codes scanned with the quantities counted
+    ' (5 and 6), and the comparison shows the two Astuccio missing.
+    <Test>
+    Public Sub VerificaInventarioConfrontaIlControlloConLInventario()
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Accedi(messaggi)
+        Dim mancanti As String()
+        Try
+            Sqlite("Database.mdb", "INSERT INTO VerificaInventarioElenchi (ID,NomeElenco,DataElenco,NumeroElenco) VALUES (1,'Inv_Centrale','2026-01-31',1);" &
+                   "INSERT INTO VerificaInventarioBase (CODICE,CampoA1,CampoA3,CampoN1,IDElenco) VALUES ('1','4006381333931','RB2140',5,1),('2','8001234567897','Astuccio',8,1);" &
+                   "INSERT INTO Table20 (CODICE,CampoA1,CampoA3,CampoN1,CampoN2) VALUES ('1','4006381333931','RB2140',5,1),('2','8001234567897','Astuccio',8,1)")
+            Premi(principale, "VerificaInventarioToolStripMenuItem")
+            Dim verifica As Form = Modulo("VerificaInventario")
+            Attendi(Function() verifica.Visible)
+            Assert.AreEqual("Centrale", Casella(verifica, "TextBox1").Text)
+            Casella(verifica, "TextBox3").Text = "Scaffale"
+            CType(Casella(verifica, "Button5"), Button).PerformClick()
+            Assert.AreEqual("Scaffale", Casella(verifica, "TextBox6").Text)
+            For Each conta As String() In {New String() {"4006381333931", "5"}, New String() {"8001234567897", "6"}}
+                Casella(verifica, "TextBox4").Text = conta(0)
+                CType(Casella(verifica, "NumericUpDown1"), NumericUpDown).Value = conta(1)
+                Chiama(verifica, "PictureBox1_Click")
+            Next
+            mancanti = CType(Casella(verifica, "DataGridView3"), DataGridView).Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells(4).Value.ToString() & " " & r.Cells(1).Value.ToString()).ToArray()
+            Assert.AreEqual({"Creare l'elenco di Controllo 'Scaffale'?", "Elenco di Controllo Salvato!"}, messaggi.ToArray())
+            Assert.AreEqual("Confronto 50%", Casella(verifica, "Label24").Text)
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual({"Astuccio 2"}, mancanti)
+        Assert.AreEqual("4006381333931|RB2140|5.0" & vbLf & "8001234567897|Astuccio|6.0", Sqlite("Database.mdb", "SELECT CampoA1,CampoA3,CampoN1 FROM VerificaInventarioControllo WHERE IDElenco=1"))
+    End Sub
+
+    ' Merce&Magazzini > Coda di Stampa Bar Code: the barcodes the loads queued, laid out 16 a page
+    ' and printed to PDF, then the queue emptied, answered Yes.
+    <Test>
+    Public Sub CodaDiStampaBarCodeStampaESvuota()
+        CodaDiStampa(False)
+    End Sub
+
+    <Test>
+    Public Sub CodaDiStampaBarCodeStampaESvuotaSuMySql()
+        CodaDiStampa(True)
+    End Sub
+
+    Private Shared Sub CodaDiStampa(ByVal remota As Boolean)
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = AccediSu(messaggi, remota)
+        Dim pdf As String()
+        Try
+            Esegui(remota, "INSERT INTO TabCodaCaricoCodBar (CODBAR,Modello,Colore,Prezzo,Linea) VALUES ('4006381333931','RB2140','Nero',130,'Classic'),('100000000007','Astuccio','Blu',5,'')")
+            Premi(principale, "StampaBarCodeToolStripMenuItem")
+            Dim coda As Form = Modulo("zCodaStampaCodBar")
+            Assert.AreEqual(2, CType(Casella(coda, "DataGridView1"), DataGridView).Rows.Count)
+            pdf = StampaPdf(Sub() CType(Casella(coda, "Button1"), Button).PerformClick())
+            Assert.AreEqual("4006381333931|1|1|1" & vbLf & "100000000007|1|1|2", Leggi(remota, "SELECT CODBAR,Pagina,Riga,Colonna FROM TabCodaStampaCodBar ORDER BY ID"))
+            CType(Casella(coda, "Button3"), Button).PerformClick()
+            Assert.AreEqual(0, CType(Casella(coda, "DataGridView1"), DataGridView).Rows.Count)
+            Assert.AreEqual({"Svuotare la coda di stampa?"}, messaggi.ToArray())
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual(1, pdf.Length)
+        Assert.AreEqual("0", Leggi(remota, "SELECT count(*) FROM TabCodaCaricoCodBar"))
+    End Sub
+
     ' Two warehouses and two items, with their Materiale rows and a load each into Centrale.
-    Private Const DueMerci As String =
+    Friend Const DueMerci As String =
         "INSERT INTO Magazzino (ID,Nome) VALUES (1,'Centrale'),(2,'Vetrina');" &
         "INSERT INTO Merce (ID,CODBAR,CODINT,Campo1,Campo2,Campo7) VALUES (1,'4006381333931','RB1','RB2140',60,130),(2,'8001234567897','AS1','Astuccio',1,5);" &
         "INSERT INTO Materiale (Nome,CodInterno,PrezzoV,PrezzoA,Merce,IVAConsigliata) VALUES ('RB2140','RB1',130,60,1,'22'),('Astuccio','AS1',5,1,2,'22');" &
@@ -309,7 +676,7 @@ Public Class Magazzino
         Return pdf
     End Function
 
-    Private Shared Sub MySqlEsegui(ByVal sql As String)
+    Friend Shared Sub MySqlEsegui(ByVal sql As String)
         Using cn As New MySqlConnection(Server)
             cn.Open()
             Call New MySqlCommand(sql, cn).ExecuteNonQuery()
