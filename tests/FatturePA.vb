@@ -200,6 +200,46 @@ Public Class FatturePA
         Assert.AreEqual("<FatturaElettronica/>", File.ReadAllText(Path.Combine(supporto, "CD2026", "IT01234567890_00001.xml.p7m")))
     End Sub
 
+    ' The same e-invoice on MariaDB: after the switch through ServerRemoto, the menu item opens
+    ' zFatturePA, which saves the document and its e-invoice in the remote database and writes the
+    ' XML with the invoice's data.
+    <Test>
+    Public Sub ZFatturePAComponeSalvaEGeneraXMLSuMariaDB()
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Dim xml As String = Path.Combine(Application.StartupPath, "IT01234567890_00001.xml")
+        File.Delete(xml)
+        Dim visti As String() = Nothing
+        Dim dialoghi As Timer = RispondiDialoghi(Nothing)
+        Try
+            PassaAMySql(principale)
+            FatturaEmessaSuMariaDB()
+            Casella(principale, "TextBox7").Text = "SI"
+            messaggi.Clear()
+            Premi(principale, "VecchieFtPAV11ToolStripMenuItem")
+            Dim fpa As Form = Modulo("zFatturePA")
+            Attendi(Function() fpa.Visible)
+            Componi(fpa)
+            Clicca(fpa, "Button51") ' SALVA DOCUMENTO
+            Clicca(fpa, "Button52") ' GENERA FILE <XML>
+            visti = messaggi.ToArray()
+        Finally
+            dialoghi.Stop()
+            Esci(principale)
+        End Try
+
+        Assert.AreEqual({"Dati Inseriti.", "Dati Inseriti.", "Dati Inseriti.", "Salvare il documento N°:1, Anno:" & Date.Today.Year & "?", "File IT01234567890_00001.xml Generato."}, visti)
+        ' The document and its e-invoice are on MariaDB, none in the Access file.
+        Assert.AreEqual("1|" & Date.Today.Year, SuMariaDB("SELECT Numero,Anno FROM DocFtPA"))
+        Assert.AreEqual("2|IT_01234567890_00001.xml|SI", SuMariaDB("SELECT Numero,NomeFile,Generata FROM FattureElettroniche"))
+        Assert.AreEqual("0", Sqlite("Database.mdb", "SELECT count(*) FROM FattureElettroniche"))
+        Dim documento As New Xml.XmlDocument()
+        documento.Load(xml)
+        For Each atteso As String In {"<IdPaese>IT</IdPaese><IdCodice>01234567890</IdCodice></IdTrasmittente>", "<Denominazione>Comune di Roma</Denominazione>", "<Descrizione>Montatura Aurora</Descrizione>", "<Descrizione>Lenti progressive</Descrizione>", "<ImponibileImporto>400.00</ImponibileImporto>"}
+            StringAssert.Contains(atteso, documento.OuterXml)
+        Next
+    End Sub
+
     ' The issued invoice composed as an e-invoice, as a user copies it into FatturePA: document 1
     ' of this year with one invoice, the transmission and seller data, the customer picked from
     ' the Anagrafica, the general data and the two rows with their VAT summary.
@@ -250,6 +290,33 @@ Public Class FatturePA
                "INSERT INTO ContenutoFattura (Fattura,Descrizione,Un,Quantità,PrezzoUni,AliquotaIVA,Sconto,CODICE,Prez3) SELECT max(ID),'Montatura Aurora','PZ',1,100,22,0,'M01',0.22 FROM Fatture;" &
                "INSERT INTO ContenutoFattura (Fattura,Descrizione,Un,Quantità,PrezzoUni,AliquotaIVA,Sconto,CODICE,Prez3) SELECT max(ID),'Lenti progressive','PZ',2,150,22,0,'L01',0.22 FROM Fatture;")
     End Sub
+
+    ' The same on MariaDB (the remote database of the MySQL mode), as zInsFattura writes them.
+    Private Sub FatturaEmessaSuMariaDB()
+        Dim oggi As Date = Date.Today
+        Using cn As New MySql.Data.MySqlClient.MySqlConnection("Data Source=127.0.0.1;Database=contabilita;User=ottica;Password=ottica;CharSet=utf8mb4;")
+            cn.Open()
+            For Each sql As String In {"INSERT INTO DatiFatture (ID,Nome,Via,N,CAP,Citta,Stato,Piva,CF) VALUES (0,'Ottica Aurora Srl','Via Roma','10','00100','Roma (RM)','Italia','01234567890','01234567890')",
+                                       "INSERT INTO Anagrafica (RagioneSociale,Cognome,Nome,CodiceFiscale,Piva,ResVia,ResN,ResCap,ResCitta,ResProvincia,ResStato) VALUES ('Comune di Roma','','','','02438750586','Via del Campidoglio','1','00186','Roma','RM','Italia')",
+                                       "INSERT INTO Fatture (Numero,Giorno,Mese,Anno,Pagamento,ST,SIN,SIM,ARTIVA,Numerazione,IPC,MarchioCE) VALUES (1," & oggi.Day & "," & oggi.Month & "," & oggi.Year & ",'Contanti','0','0','0','',' ',0,'NO')",
+                                       "INSERT INTO ClienteFattura (Fattura,RagSociale,Cognome,Nome,Via,N,CAP,Città,Piva,CF,Stato,Provincia,Intestazione) SELECT max(ID),'Comune di Roma','','','Via del Campidoglio','1','00186','Roma','02438750586','','Italia','RM','R' FROM Fatture",
+                                       "INSERT INTO ContenutoFattura (Fattura,Descrizione,Un,Quantità,PrezzoUni,AliquotaIVA,Sconto,CODICE,Prez3) SELECT max(ID),'Montatura Aurora','PZ',1,100,22,0,'M01',0.22 FROM Fatture",
+                                       "INSERT INTO ContenutoFattura (Fattura,Descrizione,Un,Quantità,PrezzoUni,AliquotaIVA,Sconto,CODICE,Prez3) SELECT max(ID),'Lenti progressive','PZ',2,150,22,0,'L01',0.22 FROM Fatture"}
+                Call New MySql.Data.MySqlClient.MySqlCommand(sql, cn).ExecuteNonQuery()
+            Next
+        End Using
+    End Sub
+
+    ' The first row of a query on MariaDB, its values joined with "|".
+    Private Function SuMariaDB(ByVal sql As String) As String
+        Using cn As New MySql.Data.MySqlClient.MySqlConnection("Data Source=127.0.0.1;Database=contabilita;User=ottica;Password=ottica;CharSet=utf8mb4;")
+            cn.Open()
+            Using rd As MySql.Data.MySqlClient.MySqlDataReader = New MySql.Data.MySqlClient.MySqlCommand(sql, cn).ExecuteReader()
+                rd.Read()
+                Return String.Join("|", Enumerable.Range(0, rd.FieldCount).Select(Function(i) rd(i).ToString()))
+            End Using
+        End Using
+    End Function
 
     ' The button of the form pressed as its user presses it: the tab pages that hold it brought to
     ' the front first.

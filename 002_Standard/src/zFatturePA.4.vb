@@ -530,7 +530,7 @@ Partial Public Class zFatturePA
         Return FatturaEliminata
     End Function
 
-    Private Sub Panel42_Paint(sender As System.Object, e As System.Windows.Forms.PaintEventArgs)
+    Private Sub Panel42_Paint(sender As System.Object, e As System.Windows.Forms.PaintEventArgs) Handles Panel42.Paint
 
     End Sub
 

@@ -574,7 +574,7 @@ Partial Public Class zFatturePA
         MsgBox("Dati Inseriti.", MsgBoxStyle.Information)
     End Sub
 
-    Private Sub DataGridView3_CellMouseDown(sender As Object, e As DataGridViewCellMouseEventArgs)
+    Private Sub DataGridView3_CellMouseDown(sender As Object, e As DataGridViewCellMouseEventArgs) Handles DataGridView3.CellMouseDown
         If e.Button = MouseButtons.Right Then
             If MsgBox("ATTENZIONE!!!" & vbCrLf & "Eliminare il Codice Articolo ID_Riga " & DataGridView3.Item(0, DataGridView3.CurrentRow.Index).Value & "?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                 DataGridView3.Rows.RemoveAt(DataGridView3.CurrentRow.Index)

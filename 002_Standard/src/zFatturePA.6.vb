@@ -360,10 +360,10 @@ Partial Public Class zFatturePA
     Private Sub TextBox127_TextChanged(sender As Object, e As EventArgs) Handles TextBox127.TextChanged
 
     End Sub
-    Private Sub DataGridView12_CellContentClick(sender As Object, e As DataGridViewCellEventArgs)
+    Private Sub DataGridView12_CellContentClick(sender As Object, e As DataGridViewCellEventArgs) Handles DataGridView12.CellContentClick
 
     End Sub
-    Private Sub DataGridView13_CellContentClick(sender As Object, e As DataGridViewCellEventArgs)
+    Private Sub DataGridView13_CellContentClick(sender As Object, e As DataGridViewCellEventArgs) Handles DataGridView13.CellContentClick
 
     End Sub
     Private Sub ComboBox25_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboBox25.SelectedIndexChanged

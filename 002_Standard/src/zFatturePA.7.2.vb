@@ -43,7 +43,7 @@ Partial Public Class zFatturePA
 
     End Sub
 
-    Private Sub DataGridView16_CellMouseDown(sender As Object, e As DataGridViewCellMouseEventArgs)
+    Private Sub DataGridView16_CellMouseDown(sender As Object, e As DataGridViewCellMouseEventArgs) Handles DataGridView16.CellMouseDown
         If e.Button = MouseButtons.Right Then
             If MsgBox("ATTENZIONE!!!" & vbNewLine &
                       "Eliminare lo Sconto/Maggiorazione del dettaglio di linea ID_Riga " & DataGridView16.Item(0, DataGridView16.CurrentRow.Index).Value & "?",
@@ -58,7 +58,7 @@ Partial Public Class zFatturePA
 
     End Sub
 
-    Private Sub DataGridView16_CellContentClick(sender As Object, e As DataGridViewCellEventArgs)
+    Private Sub DataGridView16_CellContentClick(sender As Object, e As DataGridViewCellEventArgs) Handles DataGridView16.CellContentClick
 
     End Sub
 
@@ -359,7 +359,7 @@ Partial Public Class zFatturePA
         MsgBox("Dati Inseriti.", MsgBoxStyle.Information)
     End Sub
 
-    Private Sub DataGridView18_CellMouseDown(sender As Object, e As DataGridViewCellMouseEventArgs)
+    Private Sub DataGridView18_CellMouseDown(sender As Object, e As DataGridViewCellMouseEventArgs) Handles DataGridView18.CellMouseDown
         If e.Button = MouseButtons.Right Then
             If MsgBox("ATTENZIONE!!!" & vbNewLine &
                       "Eliminare Altri Dati Gentionali ID_Riga " & DataGridView18.Item(0, DataGridView18.CurrentRow.Index).Value & "?",
@@ -457,11 +457,11 @@ Partial Public Class zFatturePA
         TextBox187.Text = DateTimePicker11.Value.Year & "-" & VarMonth & DateTimePicker11.Value.Month & "-" & VarDay & DateTimePicker11.Value.Day
     End Sub
 
-    Private Sub DataGridView7_CellContentClick(sender As Object, e As DataGridViewCellEventArgs)
+    Private Sub DataGridView7_CellContentClick(sender As Object, e As DataGridViewCellEventArgs) Handles DataGridView7.CellContentClick
 
     End Sub
 
-    Private Sub DataGridView7_CellMouseDown(sender As Object, e As DataGridViewCellMouseEventArgs)
+    Private Sub DataGridView7_CellMouseDown(sender As Object, e As DataGridViewCellMouseEventArgs) Handles DataGridView7.CellMouseDown
         If e.Button = MouseButtons.Right Then
             If MsgBox("ATTENZIONE!!!" & vbNewLine &
                       "Eliminare Dati Ordine Acquisto ID_Riga " & DataGridView7.Item(0, DataGridView7.CurrentRow.Index).Value & "?",

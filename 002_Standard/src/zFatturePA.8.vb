@@ -38,6 +38,7 @@ Partial Public Class zFatturePA
         ' when the table is empty.
         reader2.Read()
         FatturaID = reader2.Item(0)
+        TextBox9.Text = FatturaID
         reader2.Close()
 
         ' One pass per row of DataGridView1. Each pass writes one FattureElettroniche row, one row
