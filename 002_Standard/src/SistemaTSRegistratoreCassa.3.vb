@@ -434,16 +434,17 @@ Partial Public Class SistemaTSRegistratoreCassa
     End Sub
 
     Private Sub CaricaFileIxvero(ByVal percorsofile As String)
-        ' Fatture XLS: one invoice a row (A number, B date, C fiscal code, D amount, E name), read
-        ' as the Scontrini XLS file is; rows without a 16-character fiscal code, a date or a numeric
-        ' amount are left out. Invoices go as device 1, as the other invoices sent.
+        ' Fatture XLS: one invoice a row in the schema of Label58 (A number, B date, C amount, D
+        ' name, E fiscal code), read as the Scontrini XLS file is; rows without a 16-character fiscal
+        ' code, a date or a numeric amount are left out. Invoices go as device 1, as the other
+        ' invoices sent.
         Dim xlApp As Object = CreateObject("Excel.Application")
         Dim xlWb As Object = xlApp.Workbooks.Open(percorsofile)
         Dim xlSheet As Object = xlWb.Worksheets(1)
         Dim r As Integer = 1
         Do While xlSheet.Cells(r, 1).Value IsNot Nothing
-            Dim CodiceFiscale As String = xlSheet.Cells(r, 3).Value & ""
-            Dim Importo As String = xlSheet.Cells(r, 4).Value & ""
+            Dim CodiceFiscale As String = xlSheet.Cells(r, 5).Value & ""
+            Dim Importo As String = xlSheet.Cells(r, 3).Value & ""
             If CodiceFiscale.Length = 16 AndAlso IsNumeric(Importo.Replace(",", "")) AndAlso IsDate(xlSheet.Cells(r, 2).Value) Then
                 InserisciScontrinodaFile(CodiceFiscale, xlSheet.Cells(r, 1).Value & "", "1", Importo, CDate(xlSheet.Cells(r, 2).Value))
             End If
