@@ -315,9 +315,7 @@ Public Class SistemaTS
 
     <Test>
     Public Sub StoricoListaVenditeCercaCorreggeStampaEGeneraLaRicevuta()
-        Dim stampe As String = Path.Combine(Application.StartupPath, "StampeStorico")
-        If Directory.Exists(stampe) Then Directory.Delete(stampe, True)
-        EseguiStub("print", "setup", """" & stampe & """")
+        Dim stampe As String = Stampante("StampeStorico")
         Dim messaggi As New List(Of String)
         Dim principale As Form = Accedi(messaggi)
         Dim dialoghi As Timer = RispondiDialoghi()
@@ -406,6 +404,131 @@ Public Class SistemaTS
             Assert.AreEqual("RSSMRA80A01H501U|33", New MySql.Data.MySqlClient.MySqlCommand("SELECT concat(TesseraSanitaria,'|',NumScontrino) FROM StoricoListaVendite WHERE IDLista=8", cn).ExecuteScalar())
         End Using
     End Sub
+
+    <Test>
+    Public Sub UtilityFileCreaIFileDaUnFoglioEDaiDocumentiEStampaUnModulo()
+        Dim stampe As String = Stampante("StampeUtility")
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Accedi(messaggi)
+        Dim dialoghi As Timer = RispondiDialoghi()
+        Dim anteprima As Timer = StampaAnteprime()
+        Dim cartella As String = CartellaVuota()
+        Dim uscite As String() = {"fatture", "scontrini", "xml", "documenti"}.Select(Function(c) Directory.CreateDirectory(Path.Combine(cartella, c)).FullName).ToArray()
+        ' The sheet another program exports: a header row, two documents, one with no valid fiscal code.
+        Dim foglio As String = Path.Combine(cartella, "documenti.xls")
+        Dim excel As New Microsoft.Office.Interop.Excel.Application()
+        Dim libro As Microsoft.Office.Interop.Excel.Workbook = excel.Workbooks.Add()
+        Dim righe As Object()() = {New Object() {"Numero", "Data", "Importo", "Nome", "CF"}, New Object() {21, "05/03/2026", 45.5, "Rossi", "RSSMRA80A01H501U"},
+                                   New Object() {22, "06/03/2026", 30, "Bianchi", "BNCLRA85M41F205C"}, New Object() {23, "07/03/2026", 12, "Verdi", "VRDLGU75"}}
+        For r As Integer = 0 To righe.Length - 1
+            For c As Integer = 0 To 4
+                libro.Worksheets(1).Cells(r + 1, c + 1) = righe(r)(c)
+            Next
+        Next
+        libro.SaveAs(foglio)
+        excel.Quit()
+        Dim utility As Form
+        Try
+            ' Without the owner's Sistema TS data the screen opens Dati Attività STS.
+            Premi(principale, "UtilityFileToolStripMenuItem")
+            Attendi(Function() Modulo("SistemaTSdati").Visible)
+            Assert.AreEqual({"Prima di poter procedere si devono inserirei propri Dati relativi al Sistema TS."}, messaggi.ToArray())
+            Sqlite("Database.mdb", Proprietario)
+            Premi(principale, "UtilityFileToolStripMenuItem")
+            utility = Modulo("SistemaTSUtility")
+            Attendi(Function() utility.Visible)
+
+            ' From the sheet: the columns given, the file chosen with SFOGLIA.
+            CType(Casella(utility, "OpenFileDialog1"), OpenFileDialog).FileName = foglio
+            CType(Casella(utility, "Button41"), Button).PerformClick()
+            Assert.AreEqual(foglio, Casella(utility, "TextBox68").Text)
+            For Each colonna As String() In {New String() {"TextBox70", "E"}, New String() {"TextBox71", "A"}, New String() {"TextBox72", "B"}, New String() {"TextBox73", "C"}}
+                Casella(utility, colonna(0)).Text = colonna(1)
+            Next
+            Assert.AreEqual("GG/MM/AAAA", Casella(utility, "ComboBox1").Text)
+            Dim cartelle As FolderBrowserDialog = Casella(utility, "FolderBrowserDialog1")
+            cartelle.SelectedPath = uscite(0)
+            CType(Casella(utility, "Button42"), Button).PerformClick() ' CREA FILE XLS
+            ' CREA FILE XLS (SCONTRINI): the device is needed.
+            messaggi.Clear()
+            CType(Casella(utility, "Button46"), Button).PerformClick()
+            Assert.AreEqual({"Dati mancanti"}, messaggi.ToArray())
+            Casella(utility, "TextBox69").Text = "3"
+            cartelle.SelectedPath = uscite(1)
+            CType(Casella(utility, "Button46"), Button).PerformClick()
+            ' CREA FILE XML: the demo check refuses here; what the button does behind it.
+            messaggi.Clear()
+            CType(Casella(utility, "Button43"), Button).PerformClick()
+            Assert.AreEqual("Nella Versione DEMO non è consentito Procedere alla creazione di questo file.", messaggi.Single())
+            cartelle.SelectedPath = uscite(2)
+            Esegui(utility, "CreaFileXML")
+
+            ' From the program's documents of 2026: the receipts with card and register, then the invoices.
+            For Each vendita As String In {"1,'Occhiali da vista',1,120.5,'15','RSSMRA80A01H501U','2026-03-05'", "1,'Liquido',2,8,'15','RSSMRA80A01H501U','2026-03-05'",
+                                           "2,'Lenti a contatto',3,15,'16','','2026-03-20'", "3,'Montatura',1,80,'17','BNCLRA85M41F205C','2026-04-01'", "4,'Lenti',1,50,'9','BNCLRA85M41F205C','2025-12-30'"}
+                Sqlite("Database.mdb", "INSERT INTO StoricoListaVendite (IDLista,Descrizione,Qta,PrezzoUnitario,NumScontrino,TesseraSanitaria,DataLista,IDMerce,CodiceInterno,CH,IVA,ModPag,IDCliente,TipoSpesa,NumeroCassa) VALUES (" &
+                       vendita & ",0,'OCC01','S','22','Contanti',0,'AD','2')")
+            Next
+            Sqlite("Database.mdb", "INSERT INTO Fatture (ID,Numero,Giorno,Mese,Anno) VALUES (1,7,10,3,2026)")
+            Sqlite("Database.mdb", "INSERT INTO ClienteFattura (Fattura,Cognome,CF) VALUES (1,'Bianchi','BNCLRA85M41F205C')")
+            Sqlite("Database.mdb", "INSERT INTO ContenutoFattura (Fattura,Descrizione,Quantità,PrezzoUni,AliquotaIVA,Prez3) VALUES (1,'Occhiali',2,50,0.22,50), (1,'Custodia',1,10.01,0.22,10.01)")
+            CType(Casella(utility, "NumericUpDown8"), NumericUpDown).Value = 2026
+            CType(Casella(utility, "Button56"), Button).PerformClick() ' CERCA DOCUMENTI
+            Dim documenti As DataGridView = Casella(utility, "DataGridView5")
+            Assert.AreEqual({"15|05/03/2026|136,50|RSSMRA80A01H501U", "17|01/04/2026|80,00|BNCLRA85M41F205C"},
+                            documenti.Rows.Cast(Of DataGridViewRow).Select(Function(r) String.Join("|", r.Cells.Cast(Of DataGridViewCell).Select(Function(c) c.Value))).ToArray())
+            Assert.AreEqual("2", Casella(utility, "TextBox77").Text)
+            messaggi.Clear()
+            CType(Casella(utility, "Button57"), Button).PerformClick()
+            Assert.AreEqual({"Scegliere la cartella dove salvare il file."}, messaggi.ToArray())
+            cartelle.SelectedPath = uscite(3)
+            CType(Casella(utility, "Button16"), Button).PerformClick() ' SCEGLI CARTELLA
+            CType(Casella(utility, "Button57"), Button).PerformClick() ' CREA FILE XLS
+            CType(Casella(utility, "RadioButton44"), RadioButton).Checked = True
+            Assert.AreEqual(0, documenti.RowCount)
+            CType(Casella(utility, "Button56"), Button).PerformClick()
+            Assert.AreEqual({"7", "10/03/2026", "134,21", "BNCLRA85M41F205C"}, documenti.Rows(0).Cells.Cast(Of DataGridViewCell).Select(Function(c) c.Value).ToArray())
+            CType(Casella(utility, "RadioButton47"), RadioButton).Checked = True
+            messaggi.Clear()
+            CType(Casella(utility, "Button57"), Button).PerformClick() ' CREA FILE XML, behind the demo check
+            Assert.AreEqual("Nella Versione DEMO non è consentito Procedere alla creazione di questo file.", messaggi.Single())
+            Esegui(utility, "CreaFileDocumenti", True)
+
+            ' STAMPA MODULO 1, printed from its preview.
+            CType(Casella(utility, "Button55"), Button).PerformClick()
+        Finally
+            anteprima.Stop()
+            dialoghi.Stop()
+            Esci(principale)
+        End Try
+        Assert.AreEqual({"NumeroDocumento" & vbTab & "DataDocumento" & vbTab & "Importo" & vbTab & "Nominativo" & vbTab & "CodiceFiscale",
+                         " 21" & vbTab & "05/03/2026" & vbTab & "45,50" & vbTab & "---" & vbTab & "RSSMRA80A01H501U",
+                         " 22" & vbTab & "06/03/2026" & vbTab & "30,00" & vbTab & "---" & vbTab & "BNCLRA85M41F205C"}, File.ReadAllLines(Directory.GetFiles(uscite(0), "FileXLS_*.xls").Single()))
+        Assert.AreEqual({"NumeroScontrino" & vbTab & "DataScontrino" & vbTab & "Importo" & vbTab & "Dispositivo" & vbTab & "CodiceFiscale",
+                         " 21" & vbTab & "05/03/2026" & vbTab & "45,50" & vbTab & "3" & vbTab & "RSSMRA80A01H501U",
+                         " 22" & vbTab & "06/03/2026" & vbTab & "30,00" & vbTab & "3" & vbTab & "BNCLRA85M41F205C"}, File.ReadAllLines(Directory.GetFiles(uscite(1), "FileXLS_*.xls").Single()))
+        Dim xml As String = File.ReadAllText(Directory.GetFiles(uscite(2), "FileXML_*.xml").Single())
+        StringAssert.Contains("<cfProprietario>VRDGPP70C15F205N</cfProprietario>", xml)
+        Assert.AreEqual(2, xml.Split({"<documentoSpesa>"}, StringSplitOptions.None).Length - 1)
+        StringAssert.Contains("<dataEmissione>2026-03-06</dataEmissione>", xml)
+        StringAssert.Contains("<cfCittadino>BNCLRA85M41F205C</cfCittadino>", xml)
+        Assert.AreEqual({"NumeroScontrino" & vbTab & "DataScontrino" & vbTab & "Importo" & vbTab & "Dispositivo" & vbTab & "CodiceFiscale",
+                         " 15" & vbTab & "05/03/2026" & vbTab & "136,50" & vbTab & "2" & vbTab & "RSSMRA80A01H501U",
+                         " 17" & vbTab & "01/04/2026" & vbTab & "80,00" & vbTab & "2" & vbTab & "BNCLRA85M41F205C"}, File.ReadAllLines(Directory.GetFiles(uscite(3), "FileXLS_*.xls").Single()))
+        xml = File.ReadAllText(Directory.GetFiles(uscite(3), "FileXML_*.xml").Single())
+        For Each parte As String In {"<dataEmissione>2026-03-10</dataEmissione>", "<dispositivo>1</dispositivo>", "<numDocumento>7</numDocumento>", "<importo>134,21</importo>", "</precompilata>"}
+            StringAssert.Contains(parte, xml)
+        Next
+        Attendi(Function() Directory.Exists(stampe) AndAlso Directory.GetFiles(stampe, "*.pdf", SearchOption.AllDirectories).Any(Function(f) New FileInfo(f).Length > 0))
+    End Sub
+
+    ' The printer stand-in set up to put its PDFs in an empty folder of that name, returned.
+    Private Function Stampante(ByVal cartella As String) As String
+        Dim stampe As String = Path.Combine(Application.StartupPath, cartella)
+        If Directory.Exists(stampe) Then Directory.Delete(stampe, True)
+        EseguiStub("print", "setup", """" & stampe & """")
+        Return stampe
+    End Function
 
     ' A timer that prints each print preview the program opens, from the preview's own Stampa
     ' button, then closes it, as a user does (the printer stand-in turns the job into a PDF).

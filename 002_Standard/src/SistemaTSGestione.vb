@@ -84,7 +84,7 @@ Partial Public Class SistemaTSGestione
                 ' Otherwise, or if the user answers No, the screen just closes.
                 If Principale.TextBoxiAccount.Text = "0" Then
                     SistemaTSdati.Close()
-                    SistemaTSdati.MdiParent = Me
+                    SistemaTSdati.MdiParent = Principale
                     SistemaTSdati.Show()
                 End If
             End If

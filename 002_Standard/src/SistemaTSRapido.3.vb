@@ -37,7 +37,7 @@ Partial Public Class SistemaTSRapido
                 If Principale.TextBoxiAccount.Text = "0" Then
 
                     SistemaTSdati.Close()
-                    SistemaTSdati.MdiParent = Me
+                    SistemaTSdati.MdiParent = Principale
                     SistemaTSdati.Show()
 
                 End If

@@ -65,7 +65,7 @@ Partial Public Class SistemaTSRegistratoreCassa
                 ' The owner-data form opens only when TextBoxiAccount reads "0". Closing it
                 ' first makes it show again as a child of this form.
                 SistemaTSdati.Close()
-                SistemaTSdati.MdiParent = Me
+                SistemaTSdati.MdiParent = Principale
                 SistemaTSdati.Show()
             End If
         Else

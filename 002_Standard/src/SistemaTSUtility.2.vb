@@ -22,13 +22,7 @@ Partial Public Class SistemaTSUtility
     ''' </summary>
     Private Sub CreaFileXML()
 
-        Dim strHtml As String = "<precompilata>" & vbCrLf
-        strHtml += vbTab & "<proprietario>" & vbCrLf
-        strHtml += vbTab & vbTab & "<codiceRegione>" & CodRegione & "</codiceRegione>" & vbCrLf
-        strHtml += vbTab & vbTab & "<codiceAsl>" & CodASL & "</codiceAsl>" & vbCrLf
-        strHtml += vbTab & vbTab & "<codiceSSA>" & CodSSA & "</codiceSSA>" & vbCrLf
-        strHtml += vbTab & vbTab & "<cfProprietario>" & CodFiscP & "</cfProprietario>" & vbCrLf
-        strHtml += vbTab & "</proprietario>" & vbCrLf
+        Dim strHtml As String = IntestazioneXML()
 
 
         Dim Contatore As Integer = 0
@@ -241,50 +235,9 @@ Partial Public Class SistemaTSUtility
 
                     If esprimiSiNo Then
 
-                        Dim MonthS As String = ""
-                        Dim DayS As String = ""
-
-                        ' Month and day are padded by hand to two digits, so year 2024, month 3
-                        ' and day 5 give "2024-03-05".
-                        If DataRicevuta.Month < 10 Then
-                            MonthS = "0"
-                        End If
-                        If DataRicevuta.Day < 10 Then
-                            DayS = "0"
-                        End If
-
-
                         ' Each accepted row becomes one documentoSpesa, with the same date used
                         ' for both emission and payment.
-                        strHtml += "<documentoSpesa>" & vbCrLf
-
-                        strHtml += vbTab & "<idSpesa>" & vbCrLf
-
-                        strHtml += vbTab & vbTab & "<pIva>" & PivaP & "</pIva>" & vbCrLf
-
-                        strHtml += vbTab & vbTab & "<dataEmissione>" _
-                        & DataRicevuta.Year & "-" & MonthS & DataRicevuta.Month & "-" & DayS & DataRicevuta.Day & "</dataEmissione>" & vbCrLf
-
-                        strHtml += vbTab & vbTab & "<numDocumentoFiscale>" & vbCrLf
-                        strHtml += vbTab & vbTab & vbTab & "<dispositivo>1</dispositivo>" & vbCrLf
-                        strHtml += vbTab & vbTab & vbTab & "<numDocumento>" & NumeroDocumento & "</numDocumento>" & vbCrLf
-                        strHtml += vbTab & vbTab & "</numDocumentoFiscale>" & vbCrLf
-
-                        strHtml += vbTab & "</idSpesa>" & vbCrLf
-
-                        strHtml += vbTab _
-                        & "<dataPagamento>" & DataRicevuta.Year & "-" & MonthS & DataRicevuta.Month & "-" & DayS & DataRicevuta.Day & "</dataPagamento>" & vbCrLf
-                        strHtml += vbTab & "<flagOperazione>I</flagOperazione>" & vbCrLf
-
-
-                        strHtml += vbTab & "<cfCittadino>" & CodFiscC & "</cfCittadino>" & vbCrLf
-
-                        strHtml += vbTab & "<voceSpesa>" & vbCrLf
-                        strHtml += vbTab & vbTab & " <tipoSpesa>AD</tipoSpesa>" & vbCrLf
-                        strHtml += vbTab & vbTab & " <importo>" & Importo & "</importo>" & vbCrLf
-                        strHtml += vbTab & "</voceSpesa>" & vbCrLf
-
-                        strHtml += "</documentoSpesa>" & vbCrLf
+                        strHtml += DocumentoSpesaXML(DataRicevuta, "1", NumeroDocumento, CodFiscC, Importo)
                         Contatore += 1
                         ProgressBar4.Value += 1
                     End If
@@ -389,15 +342,18 @@ Partial Public Class SistemaTSUtility
 
     End Sub
 
-    Private Sub SistemaTSUtility_Load(sender As Object, e As EventArgs)
-
+    Private Sub SistemaTSUtility_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        NumericUpDown8.Value = Date.Today.Year
+        ' Both modules print on the program's printer, until SCEGLI STAMPANTE picks another.
+        If Principale.TextBox8.Text <> "" Then PrintDocument1.PrinterSettings.PrinterName = Principale.TextBox8.Text
+        PrintDocument2.PrinterSettings = PrintDocument1.PrinterSettings
     End Sub
 
     ''' <summary>
     ''' The owner fields must be loaded here, because CreaFileXML reads them from the form and
     ''' writes them into the proprietario block.
     ''' </summary>
-    Private Sub SistemaTSUtility_Shown(sender As Object, e As EventArgs)
+    Private Sub SistemaTSUtility_Shown(sender As Object, e As EventArgs) Handles MyBase.Shown
         PictureBox55.Image = ArcImg.PictureBoxMod2A.Image
         PictureBox56.Image = ArcImg.PictureBoxMod1A.Image
         CaricaDatiProprietario()
@@ -463,7 +419,7 @@ Partial Public Class SistemaTSUtility
             MsgBox("Prima di poter procedere si devono inserirei propri Dati relativi al Sistema TS.", MsgBoxStyle.OkOnly)
             If Principale.TextBoxiAccount.Text = "0" Then
                 SistemaTSdati.Close()
-                SistemaTSdati.MdiParent = Me
+                SistemaTSdati.MdiParent = Principale
                 SistemaTSdati.Show()
             End If
 

@@ -55,7 +55,11 @@ Partial Public Class SistemaTSUtility
 
     End Sub
 
-    Private Sub CreaFileXLS()
+    ''' <summary>
+    ''' Dispositivo "" makes the invoices' file (header Nominativo, "---" in that column); a device
+    ''' number makes the receipts' file, with that device in every row.
+    ''' </summary>
+    Private Sub CreaFileXLS(Optional ByVal Dispositivo As String = "")
 
         Dim Data As DateTime
         Dim NumeroDurante As String = ""
@@ -63,7 +67,7 @@ Partial Public Class SistemaTSUtility
         Dim Riga As Integer
         Dim TotaleRighe As Integer
 
-        Dim Estratto_Riga As String = "NumeroDocumento" & vbTab & "DataDocumento" & vbTab & "Importo" & vbTab & "Nominativo" & vbTab & "CodiceFiscale" & vbCrLf
+        Dim Estratto_Riga As String = IntestazioneXLS(Dispositivo <> "")
         Dim Esportazione As String
 
         Riga = 0
@@ -211,12 +215,8 @@ Partial Public Class SistemaTSUtility
 
                 If RigaOK = True Then
 
-                    ' Each output row starts with a space. The fourth field is always "---", which
-                    ' matches the five header columns. Only the first 10 characters of the
-                    ' culture-formatted date are kept.
-                    Estratto_Riga = Estratto_Riga & " " & Numero.ToString & vbTab & Data.ToString.Substring(0, 10) & vbTab & _
-                    Principale.ControlloDecimali(ImportoDurante).ToString & vbTab & "---" & vbTab & _
-                    Documento.ToString & vbCrLf
+                    ' The fourth field is "---" in the invoices' file, the device in the receipts'.
+                    Estratto_Riga = Estratto_Riga & RigaXLS(Numero, Data, ImportoDurante, If(Dispositivo = "", "---", Dispositivo), Documento)
                     Riga = Riga + 1
                     ProgressBar4.Value = ProgressBar4.Value + 1
 

@@ -40,7 +40,7 @@ Partial Public Class SistemaTSXML
                 ' Closing first discards any open default instance, so the form reopens fresh as
                 ' an MDI child.
                 SistemaTSdati.Close()
-                SistemaTSdati.MdiParent = Me
+                SistemaTSdati.MdiParent = Principale
                 SistemaTSdati.Show()
             End If
         Else
