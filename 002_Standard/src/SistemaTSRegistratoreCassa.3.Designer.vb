@@ -1165,9 +1165,9 @@ Partial Class SistemaTSRegistratoreCassa
         '
         'RadioButton12
         '
-        Me.RadioButton12.AutoSize = True
         Me.RadioButton12.Location = New System.Drawing.Point(4, 26)
         Me.RadioButton12.Name = "RadioButton12"
+        Me.RadioButton12.Size = New System.Drawing.Size(62, 20)
         Me.RadioButton12.TabIndex = 1
         Me.RadioButton12.Text = "Dal"
         Me.RadioButton12.UseVisualStyleBackColor = True
@@ -1198,9 +1198,9 @@ Partial Class SistemaTSRegistratoreCassa
         '
         'RadioButton13
         '
-        Me.RadioButton13.AutoSize = True
         Me.RadioButton13.Location = New System.Drawing.Point(4, 50)
         Me.RadioButton13.Name = "RadioButton13"
+        Me.RadioButton13.Size = New System.Drawing.Size(74, 20)
         Me.RadioButton13.TabIndex = 5
         Me.RadioButton13.Text = "Anno"
         Me.RadioButton13.Checked = True
@@ -1218,9 +1218,9 @@ Partial Class SistemaTSRegistratoreCassa
         '
         'RadioButton14
         '
-        Me.RadioButton14.AutoSize = True
         Me.RadioButton14.Location = New System.Drawing.Point(180, 50)
         Me.RadioButton14.Name = "RadioButton14"
+        Me.RadioButton14.Size = New System.Drawing.Size(70, 20)
         Me.RadioButton14.TabIndex = 7
         Me.RadioButton14.Text = "Tutti"
         Me.RadioButton14.UseVisualStyleBackColor = True
@@ -1249,9 +1249,9 @@ Partial Class SistemaTSRegistratoreCassa
         '
         'RadioButton10
         '
-        Me.RadioButton10.AutoSize = True
         Me.RadioButton10.Location = New System.Drawing.Point(4, 26)
         Me.RadioButton10.Name = "RadioButton10"
+        Me.RadioButton10.Size = New System.Drawing.Size(70, 20)
         Me.RadioButton10.TabIndex = 1
         Me.RadioButton10.Text = "C.F."
         Me.RadioButton10.UseVisualStyleBackColor = True
@@ -1266,9 +1266,9 @@ Partial Class SistemaTSRegistratoreCassa
         '
         'RadioButton11
         '
-        Me.RadioButton11.AutoSize = True
         Me.RadioButton11.Location = New System.Drawing.Point(4, 50)
         Me.RadioButton11.Name = "RadioButton11"
+        Me.RadioButton11.Size = New System.Drawing.Size(90, 20)
         Me.RadioButton11.TabIndex = 3
         Me.RadioButton11.Text = "Tutti"
         Me.RadioButton11.Checked = True
@@ -1650,18 +1650,18 @@ Partial Class SistemaTSRegistratoreCassa
         '
         'RadioButton22
         '
-        Me.RadioButton22.AutoSize = True
         Me.RadioButton22.Location = New System.Drawing.Point(4, 28)
         Me.RadioButton22.Name = "RadioButton22"
+        Me.RadioButton22.Size = New System.Drawing.Size(100, 20)
         Me.RadioButton22.TabIndex = 1
         Me.RadioButton22.Text = "Inoltrato"
         Me.RadioButton22.UseVisualStyleBackColor = True
         '
         'RadioButton23
         '
-        Me.RadioButton23.AutoSize = True
         Me.RadioButton23.Location = New System.Drawing.Point(110, 28)
         Me.RadioButton23.Name = "RadioButton23"
+        Me.RadioButton23.Size = New System.Drawing.Size(110, 20)
         Me.RadioButton23.TabIndex = 2
         Me.RadioButton23.Text = "Da Inoltrare"
         Me.RadioButton23.UseVisualStyleBackColor = True

@@ -538,9 +538,9 @@ Partial Class SistemaTSUtility
         '
         'RadioButton43
         '
-        Me.RadioButton43.AutoSize = True
-        Me.RadioButton43.Location = New System.Drawing.Point(4, 6)
+        Me.RadioButton43.Location = New System.Drawing.Point(4, 5)
         Me.RadioButton43.Name = "RadioButton43"
+        Me.RadioButton43.Size = New System.Drawing.Size(100, 20)
         Me.RadioButton43.TabIndex = 0
         Me.RadioButton43.Text = "Scontrini"
         Me.RadioButton43.Checked = True
@@ -548,18 +548,18 @@ Partial Class SistemaTSUtility
         '
         'RadioButton44
         '
-        Me.RadioButton44.AutoSize = True
-        Me.RadioButton44.Location = New System.Drawing.Point(112, 6)
+        Me.RadioButton44.Location = New System.Drawing.Point(112, 5)
         Me.RadioButton44.Name = "RadioButton44"
+        Me.RadioButton44.Size = New System.Drawing.Size(90, 20)
         Me.RadioButton44.TabIndex = 1
         Me.RadioButton44.Text = "Fatture"
         Me.RadioButton44.UseVisualStyleBackColor = True
         '
         'RadioButton45
         '
-        Me.RadioButton45.AutoSize = True
-        Me.RadioButton45.Location = New System.Drawing.Point(214, 6)
+        Me.RadioButton45.Location = New System.Drawing.Point(214, 5)
         Me.RadioButton45.Name = "RadioButton45"
+        Me.RadioButton45.Size = New System.Drawing.Size(136, 20)
         Me.RadioButton45.TabIndex = 2
         Me.RadioButton45.Text = "Ricevute Fiscali"
         Me.RadioButton45.UseVisualStyleBackColor = True
@@ -703,9 +703,9 @@ Partial Class SistemaTSUtility
         '
         'RadioButton46
         '
-        Me.RadioButton46.AutoSize = True
-        Me.RadioButton46.Location = New System.Drawing.Point(4, 10)
+        Me.RadioButton46.Location = New System.Drawing.Point(4, 9)
         Me.RadioButton46.Name = "RadioButton46"
+        Me.RadioButton46.Size = New System.Drawing.Size(90, 20)
         Me.RadioButton46.TabIndex = 0
         Me.RadioButton46.Text = "File XLS"
         Me.RadioButton46.Checked = True
@@ -722,9 +722,9 @@ Partial Class SistemaTSUtility
         '
         'RadioButton47
         '
-        Me.RadioButton47.AutoSize = True
-        Me.RadioButton47.Location = New System.Drawing.Point(140, 10)
+        Me.RadioButton47.Location = New System.Drawing.Point(140, 9)
         Me.RadioButton47.Name = "RadioButton47"
+        Me.RadioButton47.Size = New System.Drawing.Size(90, 20)
         Me.RadioButton47.TabIndex = 2
         Me.RadioButton47.Text = "File XML"
         Me.RadioButton47.UseVisualStyleBackColor = True
