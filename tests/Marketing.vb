@@ -340,6 +340,94 @@ Public Class Marketing
         Return Casella(tessere, risultato).Text
     End Function
 
+    ' Tessere Fidelity > Anagrafica Tessere lists the cards with their holders and points, and finds
+    ' one by its holder; Impostazioni saves the value of the points, which Principale takes at once.
+    <Test>
+    Public Sub AnagraficaEImpostazioniTessere()
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Try
+            Sqlite("Database.mdb", "INSERT INTO Anagrafica (ID,RagioneSociale,Cognome,Nome) VALUES " & ClientiConTessera & ";INSERT INTO TessereFidelity " & TessereDeiClienti)
+            AnagraficaEImpostazioni(principale, "")
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual("GOLD|5.0" & vbLf & "SILVER|2.0" & vbLf & "IVORY|1.0" & vbLf & "STAR|40.0", Sqlite("Database.mdb", "SELECT Tipo,Valore FROM SetPointFidelity ORDER BY ID"))
+        Assert.AreEqual("Impostazioni salvate.", messaggi(0))
+    End Sub
+
+    ' The same on MariaDB (zAnagraficaFidelity, zImpostazioniFidelity).
+    <Test>
+    Public Sub AnagraficaEImpostazioniTessereSuMySql()
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Try
+            PassaAMySql(principale)
+            messaggi.Clear()
+            MySqlEsegui("INSERT INTO Anagrafica (ID,RagioneSociale,Cognome,Nome) VALUES " & ClientiConTessera & ";INSERT INTO TessereFidelity " & TessereDeiClienti)
+            AnagraficaEImpostazioni(principale, "z")
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual("GOLD|5;SILVER|2;IVORY|1;STAR|40", MySqlLeggi("SELECT GROUP_CONCAT(CONCAT_WS('|',Tipo,CAST(Valore AS SIGNED)) ORDER BY ID SEPARATOR ';') FROM SetPointFidelity"))
+        Assert.AreEqual("Impostazioni salvate.", messaggi(0))
+    End Sub
+
+    Private Const ClientiConTessera As String = "(1,'','Rossi','Mario'),(2,'','Bianchi','Anna')"
+    Private Const TessereDeiClienti As String = "(Codice,IDCliente,DataIN,PuntiA1,PuntiA2,PuntiA4,PuntiA10) VALUES ('1100000000006','1','2024-01-15',120,3,10,2),('1100000000013','2','2024-02-01',80,0,5,0)"
+
+    ' The register and the settings opened from their menu items (z: the prefix of the forms the
+    ' mode opens), the register searched, the GOLD and STAR values changed and saved.
+    Private Shared Sub AnagraficaEImpostazioni(ByVal principale As Form, ByVal z As String)
+        Premi(principale, "AnagraficaTessereToolStripMenuItem")
+        Dim registro As Form = Modulo(z & "AnagraficaFidelity")
+        Dim tessere As DataGridView = Casella(registro, "DataGridView1")
+        Dim righe = Function() tessere.Rows.Cast(Of DataGridViewRow).Select(Function(r) String.Join("|", r.Cells.Cast(Of DataGridViewCell).Select(Function(c) c.Value))).ToArray()
+        Assert.AreEqual({"1100000000006|Rossi Mario|15/01/2024|130|3|0|2", "1100000000013|Bianchi Anna|01/02/2024|85|0|0|0"}, righe())
+        Casella(registro, "TextBox1").Text = "bianchi"
+        Assert.AreEqual({"1100000000013|Bianchi Anna|01/02/2024|85|0|0|0"}, righe())
+        Assert.AreEqual("1", Casella(registro, "Label3").Text)
+
+        Premi(principale, "ImpostazioniToolStripMenuItem")
+        Dim impostazioni As Form = Modulo(z & "ImpostazioniFidelity")
+        Assert.AreEqual("10|1|1|50", String.Join("|", {"TextBox1", "TextBox2", "TextBox3", "TextBox4"}.Select(Function(n) Casella(impostazioni, n).Text)))
+        Casella(impostazioni, "TextBox1").Text = "5"
+        Casella(impostazioni, "TextBox2").Text = "2"
+        Casella(impostazioni, "TextBox4").Text = "40"
+        CType(Casella(impostazioni, "Button1"), Button).PerformClick()
+        Assert.AreEqual("5|2|40", Casella(principale, "TextBoxGOLD").Text & "|" & Casella(principale, "TextBoxSILVER").Text & "|" & Casella(principale, "TextBoxSTAR").Text)
+    End Sub
+
+    ' The client's card (Anagrafiche > Clienti, the client opened) prints the client's fidelity card:
+    ' STAMPA TESSERA, then Stampa, becomes a PDF.
+    <Test>
+    Public Sub StampaTesseraDallaSchedaCliente()
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Dim pdf As String()
+        Try
+            Sqlite("Database.mdb", "INSERT INTO Anagrafica (ID,RagioneSociale,Cognome,Nome) VALUES " & ClientiConTessera & ";INSERT INTO TessereFidelity " & TessereDeiClienti & ";INSERT INTO DatiFatture (ID,Nome) VALUES (0,'Ottica Prova');" &
+                   "UPDATE Anagrafica SET Data=date('now'),DataNascita='1980-01-01 00:00:00'") ' entered this year, as the register lists by default, and born
+            Premi(principale, "ClientiToolStripMenuItem1")
+            Dim registro As Form = Modulo("AnagraficaClienti")
+            Attendi(Function() registro.Visible)
+            CType(Casella(registro, "RadioButton2"), RadioButton).Checked = True ' Cognome
+            Casella(registro, "TextBox1").Text = "Bianchi"
+            CType(Casella(registro, "Button4"), Button).PerformClick()
+            CType(Casella(registro, "Button5"), Button).PerformClick()
+            Dim scheda As Form = Modulo("SchedaCliente")
+            Attendi(Function() scheda.Visible)
+            CType(Casella(scheda, "Button5s"), Button).PerformClick()
+            Dim tessera As Form = Modulo("StampaTessera")
+            Attendi(Function() tessera.Visible)
+            Assert.AreEqual("1100000000013|Bianchi Anna", Casella(tessera, "Label2").Text & "|" & Casella(tessera, "Label4").Text)
+            pdf = StampaPdf(Sub() CType(Casella(tessera, "Button1"), Button).PerformClick())
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual(1, pdf.Length, String.Join(" / ", messaggi))
+    End Sub
+
     ' Regali > Promozione Bonus shows the card number the rewards programme gives this machine: the
     ' digits of its volume serial.
     <Test>
