@@ -340,6 +340,54 @@ Public Class Marketing
         Return Casella(tessere, risultato).Text
     End Function
 
+    ' Marketing && Statistiche: the goods situation (all types, unloads) exported to Excel: the export
+    ' asked Yes, the folder picked in its dialog; the workbook written from the blank one the program
+    ' keeps (Files\Bianco.xlsx) is read back.
+    <Test>
+    Public Sub MarketingEsportaLaSituazioneMerceInExcel()
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Dim cartella As String = Path.Combine(Application.StartupPath, "EsportaMarketing")
+        If Directory.Exists(cartella) Then Directory.Delete(cartella, True)
+        Directory.CreateDirectory(cartella)
+        Try
+            Sqlite("Database.mdb", "INSERT INTO Magazzino (ID,Nome) VALUES (1,'Negozio'),(2,'Deposito');" &
+                   "INSERT INTO Table20 (CODICE,CampoA1,CampoA3,CampoN1,CampoV1,CampoV2,CampoN2,CampoA10,CampoA6,CampoA11) VALUES " &
+                   "('1','8001','Montatura Rossa',4,40,100,1,'Vista','Linea A','Lenti Srl'),('2','8002','Occhiale Sole',2,30,80,2,'Sole','Linea B','Montature Spa');" &
+                   "INSERT INTO Movimenti (Merce,Data,Tipologia,Quantita) VALUES (1,date('now'),'CARICO',5),(1,date('now'),'SCARICO',1),(2,date('now'),'CARICO',2)")
+            Premi(principale, "StatisticheVenditeToolStripMenuItem")
+            Dim marketing As Form = Modulo("Marketing")
+            CType(Casella(marketing, "RadioButton2"), RadioButton).Checked = True ' unloads
+            CType(Casella(marketing, "RadioButton5"), RadioButton).Checked = True ' all types
+            Assert.AreEqual(2, CType(Casella(marketing, "DataGridView3"), DataGridView).RowCount, String.Join(" / ", messaggi))
+            CType(Casella(marketing, "FolderBrowserDialog1"), FolderBrowserDialog).SelectedPath = cartella
+            Dim timer As New Timer With {.Interval = 100}
+            AddHandler timer.Tick, Sub()
+                                       For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                                           If f.GetType().Name = "DialogForm" AndAlso f.Visible Then f.DialogResult = DialogResult.OK
+                                       Next
+                                   End Sub
+            timer.Start()
+            Try
+                CType(Casella(marketing, "Button5"), Button).PerformClick()
+            Finally
+                timer.Stop()
+            End Try
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual("Esportare la tabella in formato Excel?", messaggi(0))
+        Dim libro As String = Directory.GetFiles(cartella, "Foglio_Marketing_*.xlsx").Single()
+        Dim foglio As NPOI.SS.UserModel.ISheet
+        Using fs As New FileStream(libro, FileMode.Open, FileAccess.Read)
+            foglio = New NPOI.XSSF.UserModel.XSSFWorkbook(fs).GetSheet("Foglio1")
+        End Using
+        Dim riga = Function(r As Integer) String.Join("|", Enumerable.Range(0, 9).Select(Function(c) If(foglio.GetRow(r)?.GetCell(c), "").ToString()))
+        Assert.AreEqual("N°|BarCode|Modello (Linea)|Carico|Giacenza|Scarico|(%)Scarico|Valore €|Prezzo €", riga(3))
+        Assert.AreEqual("1|8001|Montatura Rossa (Linea A)|5|4|1|20 %|40|100", riga(4))
+        Assert.AreEqual("2|8002|Occhiale Sole (Linea B)|2|2|0|0 %|30|80", riga(5))
+    End Sub
+
     ' Tessere Fidelity > Anagrafica Tessere lists the cards with their holders and points, and finds
     ' one by its holder; Impostazioni saves the value of the points, which Principale takes at once.
     <Test>
