@@ -388,6 +388,42 @@ Public Class Marketing
         Assert.AreEqual("2|8002|Occhiale Sole (Linea B)|2|2|0|0 %|30|80", riga(5))
     End Sub
 
+    ' Marketing && Statistiche on MariaDB (zMarketing): a supplier picked shows its families; Vendite
+    ' shows the goods with their loads and sales, stock and prices, and their totals.
+    <Test>
+    Public Sub MarketingFamiglieEVenditeSuMySql()
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Dim famiglie, merci As String()
+        Dim totali As String
+        Try
+            PassaAMySql(principale)
+            messaggi.Clear()
+            MySqlEsegui("INSERT INTO Magazzino (ID,Nome) VALUES (1,'Negozio'),(2,'Deposito');" &
+                        "INSERT INTO Table20 (CODICE,CampoA1,CampoA3,CampoN1,CampoV1,CampoV2,CampoN2,CampoA10,CampoA6,CampoA11) VALUES " &
+                        "('1','8001','Montatura Rossa',4,40,100,1,'Vista','Linea A','Lenti Srl'),('2','8002','Occhiale Sole',2,30,80,2,'Sole','Linea B','Lenti Srl'),('3','8003','Lente',10,5,12,1,'Vista','Linea C','Altro Srl');" &
+                        "INSERT INTO Movimenti (Merce,Data,Tipologia,Quantita) VALUES (1,CURDATE(),'CARICO',5),(2,CURDATE(),'CARICO',4),(3,CURDATE(),'CARICO',10);" &
+                        "INSERT INTO StatCli (IDMerce,Data,Qta) VALUES (1,CURDATE(),1),(2,CURDATE(),2)")
+            Premi(principale, "StatisticheVenditeToolStripMenuItem")
+            Dim marketing As Form = Modulo("zMarketing")
+            CType(Casella(marketing, "ComboBox1"), ComboBox).SelectedItem = "Lenti Srl"
+            famiglie = Righe(Casella(marketing, "DataGridView5"), 1, 5)
+            CType(Casella(marketing, "RadioButton1"), RadioButton).Checked = True ' sales
+            merci = Righe(Casella(marketing, "DataGridView3"), 1, 9)
+            totali = String.Join("|", {"TextBox4", "TextBox5", "TextBox6", "TextBox13"}.Select(Function(n) Casella(marketing, n).Text))
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual({"Lenti Srl|Sole|2|60,00|100,00", "Lenti Srl|Vista|4|160,00|240,00"}, famiglie, String.Join(" / ", messaggi))
+        Assert.AreEqual({"8001|Montatura Rossa (Linea A)|5|4|Negozio|1|20 %|40|100", "8002|Occhiale Sole (Linea B)|4|2|Deposito|2|50 %|30|80", "8003|Lente (Linea C)|10|10|Negozio|0|0 %|5|12"}, merci)
+        Assert.AreEqual("16|€ 75|€ 192|3", totali)
+    End Sub
+
+    ' The cells da to a of each row of the grid, joined by "|".
+    Private Shared Function Righe(ByVal griglia As DataGridView, ByVal da As Integer, ByVal a As Integer) As String()
+        Return griglia.Rows.Cast(Of DataGridViewRow).Select(Function(r) String.Join("|", Enumerable.Range(da, a - da + 1).Select(Function(c) r.Cells(c).Value))).ToArray()
+    End Function
+
     ' Tessere Fidelity > Anagrafica Tessere lists the cards with their holders and points, and finds
     ' one by its holder; Impostazioni saves the value of the points, which Principale takes at once.
     <Test>

@@ -339,7 +339,7 @@ Partial Class Marketing
         Me.DataGridView2.Location = New System.Drawing.Point(10, 20)
         Me.DataGridView2.Size = New System.Drawing.Size(300, 140)
         Me.DataGridView2.Columns(0).HeaderText = "N°"
-        Me.DataGridView2.Columns(1).HeaderText = "Gruppo"
+        Me.DataGridView2.Columns(1).HeaderText = "Fornitore"
         Me.DataGridView2.Columns(2).HeaderText = "Linea"
         '
         'DataGridView3
@@ -370,7 +370,7 @@ Partial Class Marketing
         Me.DataGridView5.Location = New System.Drawing.Point(325, 48)
         Me.DataGridView5.Size = New System.Drawing.Size(641, 142)
         Me.DataGridView5.Columns(0).HeaderText = "N°"
-        Me.DataGridView5.Columns(1).HeaderText = "Gruppo"
+        Me.DataGridView5.Columns(1).HeaderText = "Fornitore"
         Me.DataGridView5.Columns(2).HeaderText = "Famiglia"
         Me.DataGridView5.Columns(3).HeaderText = "Pezzi"
         Me.DataGridView5.Columns(4).HeaderText = "Valore €"
@@ -458,7 +458,7 @@ Partial Class Marketing
         '
         Me.GroupBox2.Location = New System.Drawing.Point(12, 240)
         Me.GroupBox2.Size = New System.Drawing.Size(976, 200)
-        Me.GroupBox2.Text = "Situazione per Gruppo e Linea"
+        Me.GroupBox2.Text = "Situazione per Fornitore e Linea"
         Me.GroupBox2.Name = "GroupBox2"
         Me.GroupBox2.Controls.Add(Me.DataGridView2)
         Me.GroupBox2.Controls.Add(Me.Label6)
@@ -486,7 +486,7 @@ Partial Class Marketing
         'Label11
         '
         Me.Label11.Location = New System.Drawing.Point(325, 23)
-        Me.Label11.Text = "Gruppo:"
+        Me.Label11.Text = "Fornitore:"
         Me.Label11.AutoSize = True
         Me.Label11.Name = "Label11"
         '

@@ -117,6 +117,63 @@ Partial Public Class zMarketing
 
 
 
+    ''' <summary>
+    ''' Fills DataGridView3 with one row per Table20 item of the line in ComboBox2 (every line when
+    ''' none is chosen), as Marketing's SituazioneMerce5 does on the Access file: its loads, its sales
+    ''' (RadioButton1) or unloads and their share of the loads, in the period of CheckBox1 when it is
+    ''' ticked; its stock, warehouse and prices. The totals go to TextBox4, TextBox5, TextBox6, TextBox13.
+    ''' </summary>
     Private Sub SituazioneMerce5()
+        Dim Periodo As String = If(CheckBox1.Checked, " AND Data>=@dal AND Data<=@al", "")
+        DataGridView3.Columns(6).HeaderText = If(RadioButton1.Checked, "Vendite", "Scarico")
+        DataGridView3.Columns(7).HeaderText = "(%)" & DataGridView3.Columns(6).HeaderText
+        DataGridView3.Rows.Clear()
+        ' Closed and opened again, as SituazioneAnagrafica does: a routine stopped by an error may leave a reader open on it.
+        objConnection.Close()
+        objConnection.Open()
+        Dim Magazzini As New Dictionary(Of String, String)
+        Dim cmd As New MySqlCommand("SELECT ID,Nome FROM Magazzino", objConnection)
+        Dim reader As MySqlDataReader = cmd.ExecuteReader
+        While reader.Read()
+            Magazzini(reader(0).ToString) = reader(1).ToString
+        End While
+        reader.Close()
+        Dim Merci As New DataTable
+        cmd = New MySqlCommand("SELECT CODICE,CampoA1,CampoA3,CampoN1,CampoV1,CampoV2,CampoN2,CampoA6 FROM Table20" & If(ComboBox2.Text = "", "", " WHERE CampoA6=@linea") & " ORDER BY CampoA6", objConnection)
+        cmd.Parameters.AddWithValue("@linea", ComboBox2.Text)
+        Merci.Load(cmd.ExecuteReader)
+        Dim Pezzi, Uscite As Integer
+        Dim Valore, Prezzo As Double
+        For Each m As DataRow In Merci.Rows
+            Dim Carico As Integer = Somma("SELECT SUM(Quantita) FROM Movimenti WHERE Merce=@merce AND Tipologia='CARICO'" & Periodo, m(0))
+            Dim Uscita As Integer = Somma(If(RadioButton1.Checked, "SELECT SUM(Qta) FROM StatCli WHERE IDMerce=@merce", "SELECT SUM(Quantita) FROM Movimenti WHERE Merce=@merce AND Tipologia='SCARICO'") & Periodo, m(0))
+            Dim Giacenza As Integer = If(CheckBox1.Checked, CalcolaGiacenza(m(0)), m(3))
+            Dim Magazzino As String = m(6).ToString
+            Magazzini.TryGetValue(Magazzino, Magazzino)
+            ' With no line chosen the model shows its line, "(Indefinita)" when it has none.
+            DataGridView3.Rows.Add(m(0), m(1), If(ComboBox2.Text = "", m(2) & " (" & If(m(7).ToString.Trim = "", "Indefinita", m(7)) & ")", m(2)), Carico, Giacenza, Magazzino,
+                                   Uscita, Math.Round(Uscita / Carico * 100, 2, MidpointRounding.AwayFromZero) & " %", m(4), m(5))
+            Pezzi += Giacenza
+            Uscite += Uscita
+            Valore += If(IsDBNull(m(4)), 0, m(4))
+            Prezzo += If(IsDBNull(m(5)), 0, m(5))
+        Next
+        ' The warehouse is shown only when the goods stand in more than one.
+        DataGridView3.Columns(5).Visible = Merci.DefaultView.ToTable(True, "CampoN2").Rows.Count > 1
+        TextBox4.Text = Pezzi
+        TextBox5.Text = "€ " & Valore
+        TextBox6.Text = "€ " & Prezzo
+        TextBox13.Text = Uscite
+        objConnection.Close()
     End Sub
+
+    ' What the query sums for the item, in the period of the pickers where it asks for one; 0 for no rows.
+    Private Function Somma(ByVal sql As String, ByVal merce As Object) As Integer
+        Dim cmd As New MySqlCommand(sql, objConnection)
+        cmd.Parameters.AddWithValue("@merce", merce)
+        cmd.Parameters.AddWithValue("@dal", DateTimePicker1.Value.Date)
+        cmd.Parameters.AddWithValue("@al", DateTimePicker2.Value.Date)
+        Dim valore As Object = cmd.ExecuteScalar()
+        Return If(IsDBNull(valore), 0, CInt(valore))
+    End Function
 End Class

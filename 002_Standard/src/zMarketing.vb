@@ -510,6 +510,26 @@ Partial Public Class zMarketing
     End Sub
 
 
+    ''' <summary>
+    ''' Fills DataGridView5 with one row per family (CampoA10) of Table20, of every group ("*Tutti*")
+    ''' or of the group in ComboBox1, with its pieces, their value and the margin on it, as
+    ''' Marketing's SituazioneMerce4 does on the Access file.
+    ''' </summary>
     Private Sub SituazioneMerce4()
+        DataGridView5.Rows.Clear()
+        ' Closed and opened again, as SituazioneAnagrafica does: a routine stopped by an error may leave a reader open on it.
+        objConnection.Close()
+        objConnection.Open()
+        Dim Gruppo As String = ComboBox1.Text
+        Dim cmd As New MySqlCommand("SELECT CampoA10,SUM(CampoN1),SUM(CampoV1*CampoN1),SUM(CampoV2*CampoN1) FROM Table20" & If(Gruppo = "*Tutti*", "", " WHERE CampoA11=@gruppo") & " GROUP BY CampoA10 ORDER BY CampoA10", objConnection)
+        cmd.Parameters.AddWithValue("@gruppo", Gruppo)
+        Dim reader As MySqlDataReader = cmd.ExecuteReader
+        While reader.Read()
+            Dim Valore As Double = If(IsDBNull(reader(2)), 0, reader(2))
+            DataGridView5.Rows.Add(DataGridView5.Rows.Count, If(Gruppo.Trim = "", "Indefinito", Gruppo), If(reader(0).ToString.Trim = "", "Indefinita", reader(0).ToString),
+                                   If(IsDBNull(reader(1)), 0, reader(1)), Format(Valore, "0.00"), Format(If(IsDBNull(reader(3)), 0, reader(3)) - Valore, "0.00"))
+        End While
+        reader.Close()
+        objConnection.Close()
     End Sub
 End Class
