@@ -424,6 +424,139 @@ Public Class Marketing
         Return griglia.Rows.Cast(Of DataGridViewRow).Select(Function(r) String.Join("|", Enumerable.Range(da, a - da + 1).Select(Function(c) r.Cells(c).Value))).ToArray()
     End Function
 
+    ' Ordinazioni > e-commerce on the shop's database (the ecommerce schema on MariaDB): the connection
+    ' makes the goods' types and suppliers the shop's categories and producers; a frame is moved from
+    ' the shop's warehouse to the 'ecommerce' one and published, then more pieces are added to it;
+    ' its online data are modified; a sale made online is synchronized, down to the shops' network.
+    <Test>
+    Public Sub EcommercePubblicaModificaESincronizza()
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Try
+            NegozioOnlineVuoto()
+            Sqlite("Database.mdb", "INSERT INTO Magazzino (ID,Nome) VALUES (1,'Negozio');" &
+                   "INSERT INTO Merce (ID,CODBAR,Campo1,FornitoreNome) VALUES (1,'8001','Montatura Rossa','Lenti Srl');" &
+                   "INSERT INTO Materiale (Merce,IVAconsigliata) VALUES (1,'22');" &
+                   "INSERT INTO Table20 (CODICE,CampoA1,CampoA3,CampoA10,CampoA11,CampoV1,CampoV2,CampoN1,CampoN2,Note1,Note2,Note3,Note4) VALUES ('1','8001','Montatura Rossa','VISTA','Lenti Srl',40,122,5,1,'Acetato','','','')")
+            ' The shops' network as the start-up loads it when the module is unlocked (it stays locked here).
+            For Each valore As String() In {New String() {"TextBoxROL", "1"}, New String() {"TextBoxLocal", "Ottica Prova"}, New String() {"TextBoxDominioMySql", "127.0.0.1"},
+                                            New String() {"TextBoxDataBaseMySql", "rol"}, New String() {"TextBoxUserMySql", "ottica"}, New String() {"TextBoxPassMySql", "ottica"}, New String() {"TextBoxInternetCheck", "1"}}
+                Casella(principale, valore(0)).Text = valore(1)
+            Next
+            Dim shop As Form = ApriNegozio(principale, messaggi)
+            Assert.AreEqual("Brands>Lenti Srl;Categorie>LAC;Categorie>LENTE;Categorie>SOLE;Categorie>SOLUZIONE;Categorie>VISTA", NegozioLeggi("SELECT GROUP_CONCAT(CONCAT(p.category_name,'>',c.category_name) ORDER BY p.category_name,c.category_name SEPARATOR ';') FROM negozio_hikashop_category c JOIN negozio_hikashop_category p ON p.category_id=c.category_parent_id"))
+
+            ' Three of the five frames published at 122 euro, VAT included.
+            Dim magazzino As DataGridView = Casella(shop, "DataGridViewMagazzino")
+            Assert.AreEqual(1, magazzino.RowCount)
+            Evento(magazzino, "OnSelectionChanged", EventArgs.Empty)
+            CType(Casella(shop, "NumericUpDown1"), NumericUpDown).Value = 3
+            CType(Casella(shop, "Button1"), Button).PerformClick()
+            Assert.AreEqual("Montatura Rossa|3|100.00000|VISTA|Lenti Srl|IVA 22%", NegozioLeggi("SELECT CONCAT_WS('|',p.product_name,p.product_quantity,p.product_sort_price,c.category_name,m.category_name,t.category_name) FROM negozio_hikashop_product p JOIN negozio_hikashop_category c ON c.category_id=p.product_category_id JOIN negozio_hikashop_category m ON m.category_id=p.product_manufacturer_id JOIN negozio_hikashop_category t ON t.category_id=p.product_tax_id"))
+            ' The two left added to it.
+            Evento(magazzino, "OnSelectionChanged", EventArgs.Empty)
+            Assert.AreEqual("Aggiungi Quantità", Casella(shop, "Button1").Text)
+            CType(Casella(shop, "Button1"), Button).PerformClick()
+            Assert.AreEqual("5", NegozioLeggi("SELECT product_quantity FROM negozio_hikashop_product"))
+            Assert.AreEqual("1|0" & vbLf & "2|5", Sqlite("Database.mdb", "SELECT CampoN2,CAST(CampoN1 AS INTEGER) FROM Table20 ORDER BY CampoN2"))
+
+            ' The online name modified.
+            Evento(Casella(shop, "DataGridViewOnline"), "OnSelectionChanged", EventArgs.Empty)
+            Casella(shop, "TextBox4").Text = "Montatura Rossa Lucida"
+            CType(Casella(shop, "Button4"), Button).PerformClick()
+            Assert.AreEqual("Montatura Rossa Lucida", NegozioLeggi("SELECT product_name FROM negozio_hikashop_product"))
+
+            ' Two sold online: the sale is booked and sent to the shops' network, behind the
+            ' network's module check (ControllaROL leaves it locked here).
+            NegozioEsegui("UPDATE negozio_hikashop_product SET product_quantity=3")
+            shop.GetType().GetField("ModuloROL", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).SetValue(shop, 1)
+            CType(Casella(shop, "Button3"), Button).PerformClick()
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual("SPOSTAMENTO|3" & vbLf & "SPOSTAMENTO|2" & vbLf & "SCARICO|2", Sqlite("Database.mdb", "SELECT Tipologia,CAST(Quantita AS INTEGER) FROM Movimenti ORDER BY ID"), String.Join(" / ", messaggi))
+        Assert.AreEqual("3|8001|Montatura Rossa Lucida|Ottica Prova", NegozioLeggi("SELECT CONCAT_WS('|',Qt,CodBar,Descr,NomeLocale) FROM rol.TAB1"))
+        CollectionAssert.Contains(messaggi, "Modifiche salvate.")
+    End Sub
+
+    ' e-commerce: a picture given to a product of the shop goes by FTP to the site's upload folder (an
+    ' FTP server on 127.0.0.1, python3-pyftpdlib, stands in for the site's) and into its images.
+    <Test>
+    Public Sub EcommerceCaricaUnImmagine()
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Dim sito As String = Path.Combine(Application.StartupPath, "SitoNegozio")
+        If Directory.Exists(sito) Then Directory.Delete(sito, True)
+        Directory.CreateDirectory(Path.Combine(sito, "images", "com_hikashop", "upload"))
+        Dim foto As String = Path.Combine(Application.StartupPath, "occhiale.png")
+        Using b As New Drawing.Bitmap(40, 20)
+            b.Save(foto, Drawing.Imaging.ImageFormat.Png)
+        End Using
+        Dim ftp As Process = Process.Start(New ProcessStartInfo("/usr/bin/python3", "-m pyftpdlib -i 127.0.0.1 -p 2121 -w -u ottica -P ottica -d """ & sito & """") With {.UseShellExecute = False, .RedirectStandardError = True})
+        Try
+            NegozioOnlineVuoto()
+            NegozioEsegui("INSERT INTO negozio_hikashop_product (product_name,product_description,product_quantity,product_code) VALUES ('Montatura Rossa','',2,'8001');" &
+                          "INSERT INTO negozio_hikashop_product_category (category_id,product_id) SELECT category_id,LAST_INSERT_ID() FROM negozio_hikashop_category WHERE category_name='Categorie'")
+            Dim shop As Form = ApriNegozio(principale, messaggi)
+            For Each valore As String() In {New String() {"TextBoxFTPhost", "127.0.0.1"}, New String() {"TextBoxFTPporta", "2121"}, New String() {"TextBoxFTPuser", "ottica"}, New String() {"TextBoxFTPpass", "ottica"}}
+                Casella(shop, valore(0)).Text = valore(1)
+            Next
+            CType(Casella(shop, "Button3"), Button).PerformClick() ' the online list, synchronized
+            Dim online As DataGridView = Casella(shop, "DataGridViewOnline")
+            Evento(online, "OnSelectionChanged", EventArgs.Empty)
+            ' The picture as Sfoglia gives it (its file dialog is not driven here).
+            Casella(shop, "TextBoxPercorsoImmagine").Text = foto
+            Casella(shop, "TextBoxNomeImmagine").Text = "occhiale.png"
+            CType(Casella(shop, "Button6"), Button).PerformClick()
+            Evento(online, "OnSelectionChanged", EventArgs.Empty)
+            Assert.AreEqual("Numero di Immagini : 1", Casella(shop, "Label25").Text, String.Join(" / ", messaggi))
+            Assert.AreEqual("occhiale.png", Casella(shop, "ComboBoxNomeImmagine").Text)
+        Finally
+            ftp.Kill()
+            Esci(principale)
+        End Try
+        Assert.AreEqual(File.ReadAllBytes(foto), File.ReadAllBytes(Path.Combine(sito, "images", "com_hikashop", "upload", "occhiale.png")))
+        Assert.AreEqual("occhiale.png|product", NegozioLeggi("SELECT CONCAT_WS('|',f.file_name,f.file_type) FROM negozio_hikashop_file f JOIN negozio_hikashop_product p ON p.product_id=f.file_ref_id WHERE p.product_code='8001'"))
+    End Sub
+
+    ' Ordinazioni > e-commerce opened and connected to the shop's database on MariaDB. Login checks the
+    ' account on the maker's server, which can't be had: the test begins behind it, with the shop's
+    ' settings it would load, at the connection it then makes.
+    Private Shared Function ApriNegozio(ByVal principale As Form, ByVal messaggi As List(Of String)) As Form
+        Premi(principale, "EcommerceToolStripMenuItem")
+        Dim shop As Form = Modulo("ecommerce")
+        Attendi(Function() shop.Visible)
+        Assert.AreEqual("ecommerce", Casella(shop, "TextBoxNomeMagazzino").Text)
+        For Each valore As String() In {New String() {"TextBoxDBHost", "127.0.0.1"}, New String() {"TextBoxDBName", "ecommerce"}, New String() {"TextBoxDBUser", "ottica"},
+                                        New String() {"TextBoxDBPass", "ottica"}, New String() {"TextBoxIkaShopTab", "negozio_"}}
+            Casella(shop, valore(0)).Text = valore(1)
+        Next
+        shop.GetType().GetMethod("ProvaConnessione", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(shop, Nothing)
+        Assert.AreEqual("CONNESSO", Casella(shop, "Label33").Text, String.Join(" / ", messaggi))
+        Return shop
+    End Function
+
+    ' The shop's database made anew from its schema (and the shops' network's stock emptied).
+    Private Shared Sub NegozioOnlineVuoto()
+        NegozioEsegui("DROP DATABASE IF EXISTS ecommerce")
+        EseguiStub("mariadb", "start")
+        NegozioEsegui("DELETE FROM rol.TAB1")
+    End Sub
+
+    Private Shared Sub NegozioEsegui(ByVal sql As String)
+        Using cn As New MySqlConnection(Server.Replace("contabilita", "ecommerce"))
+            cn.Open()
+            Call New MySqlCommand(sql, cn).ExecuteNonQuery()
+        End Using
+    End Sub
+
+    Private Shared Function NegozioLeggi(ByVal sql As String) As String
+        Using cn As New MySqlConnection(Server.Replace("contabilita", "ecommerce"))
+            cn.Open()
+            Return Convert.ToString(New MySqlCommand(sql, cn).ExecuteScalar(), Globalization.CultureInfo.InvariantCulture)
+        End Using
+    End Function
+
     ' Tessere Fidelity > Anagrafica Tessere lists the cards with their holders and points, and finds
     ' one by its holder; Impostazioni saves the value of the points, which Principale takes at once.
     <Test>

@@ -11,7 +11,9 @@ Partial Public Class ecommerce
     Private ModuloROL As Integer
     Private StatoInternet As Integer
     Private controlloDUE_ZERO As Integer
-    Private IDRete As String
+    ' The shops' network and this shop's name in it, as Principale loads them (CaricoMerce reads them the same way).
+    Private IDRete As String = Principale.TextBoxROL.Text
+    Private NomeLocale As String = Principale.TextBoxLocal.Text
     Private Declare Function InternetGetConnectedState Lib "wininet.dll" (ByRef Description As Integer, ByVal ReservedValue As Integer) As Boolean
 
 
@@ -378,9 +380,34 @@ FINE:
     End Sub
 
 
+    ''' <summary>
+    ''' An online sale booked here reaches the shops' network (Rete On Line): this shop's row of the
+    ''' item in the network's table TAB + IDRete (barcode and shop, as CaricoMerce and ScaricoMerce
+    ''' keep it) takes the quantity the shop now has, the one left online; the row is made when missing.
+    ''' </summary>
     Private Sub sincronizza(ByVal CodBar As String, ByVal Quantita As Object, ByVal NomeOnline As String, ByVal QtaOnline As Object)
+        Dim Rete As MySqlConnection = ConnessioneRete()
+        Rete.Open()
+        Dim Tabella As String = "`TAB" & IDRete.Replace("`", "``") & "`"
+        Dim cmd As New MySqlCommand("SELECT count(*) FROM " & Tabella & " WHERE `CodBar`=@codbar AND `NomeLocale`=@nomelocale", Rete)
+        cmd.Parameters.AddWithValue("@codbar", CodBar)
+        cmd.Parameters.AddWithValue("@nomelocale", NomeLocale)
+        If CInt(cmd.ExecuteScalar()) > 0 Then
+            cmd.CommandText = "UPDATE " & Tabella & " SET `Qt`=@qt,`Data`=CURDATE() WHERE `CodBar`=@codbar AND `NomeLocale`=@nomelocale"
+        Else
+            cmd.CommandText = "INSERT INTO " & Tabella & " (`Qt`,`CodBar`,`Descr`,`NomeLocale`,`Data`) VALUES (@qt,@codbar,@descr,@nomelocale,CURDATE())"
+        End If
+        cmd.Parameters.AddWithValue("@qt", QtaOnline)
+        cmd.Parameters.AddWithValue("@descr", NomeOnline)
+        cmd.ExecuteNonQuery()
+        Rete.Close()
     End Sub
 
+    ''' <summary>
+    ''' A load booked here because the shop holds more online than in the 'ecommerce' warehouse: the
+    ''' network's row takes the online quantity as well.
+    ''' </summary>
     Private Sub sincronizzacarico(ByVal CodBar As String, ByVal Quantita As Object, ByVal NomeOnline As String, ByVal QtaOnline As Object)
+        sincronizza(CodBar, Quantita, NomeOnline, QtaOnline)
     End Sub
 End Class

@@ -449,4 +449,105 @@ Partial Public Class ecommerce
         End Try
         If objConnection2.State = ConnectionState.Open Then objConnection2.Close()
     End Sub
+
+    ' Aggiungi Categoria, as PictureBox4.
+    Private Sub Button7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button7.Click
+        Principale.Audio("Click")
+        AGGCategoria()
+    End Sub
+
+    ' Sincronizza, as Button3.
+    Private Sub PictureBox9_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox9.Click
+        Button3_Click(sender, e)
+    End Sub
+
+    Private Sub PictureBox8_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles PictureBox8.MouseEnter
+        PictureBox8.Image = PictureBox8.ErrorImage
+    End Sub
+
+    Private Sub PictureBox8_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles PictureBox8.MouseLeave
+        PictureBox8.Image = PictureBox8.InitialImage
+    End Sub
+
+    ' The lists of categories, of weight units and of images are picked from, not typed in.
+    Private Sub ComboBoxElenco_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles ComboBoxCategoriaNome1.KeyPress, ComboBoxCategoriaNome2.KeyPress, ComboBox3.KeyPress
+        e.Handled = True
+    End Sub
+
+    ' The ID combos are kept parallel to the name combos, as the filters' are.
+    Private Sub ComboBoxCategoriaNome1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBoxCategoriaNome1.SelectedIndexChanged
+        ComboBoxCategoriaID1.SelectedIndex = ComboBoxCategoriaNome1.SelectedIndex
+    End Sub
+
+    Private Sub ComboBoxCategoriaNome2_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBoxCategoriaNome2.SelectedIndexChanged
+        ComboBoxCategoriaID2.SelectedIndex = ComboBoxCategoriaNome2.SelectedIndex
+    End Sub
+
+    ' An image of the online product picked by name, ID or address: the three lists show the same
+    ' image, and its address on the shop's site is loaded in the picture.
+    Private Sub ComboBoxImmagine_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBoxNomeImmagine.SelectedIndexChanged, ComboBoxIDImmagine.SelectedIndexChanged, ComboBoxUrlImmagine.SelectedIndexChanged
+        Dim Indice As Integer = CType(sender, ComboBox).SelectedIndex
+        For Each Elenco As ComboBox In {ComboBoxNomeImmagine, ComboBoxIDImmagine, ComboBoxUrlImmagine}
+            If Elenco.Items.Count > Indice Then Elenco.SelectedIndex = Indice
+        Next
+        Try
+            PictureBox1.Load(ComboBoxUrlImmagine.Text)
+        Catch ex As Exception
+            PictureBox1.Image = PictureBox1.InitialImage
+        End Try
+    End Sub
+
+    ' Sfoglia: the picture to give the online product, shown before it is sent.
+    Private Sub Button5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button5.Click
+        Principale.Audio("Click")
+        OpenFileDialog1.Filter = "Immagini (*.jpg;*.jpeg;*.png;*.gif)|*.jpg;*.jpeg;*.png;*.gif"
+        OpenFileDialog1.FileName = ""
+        If OpenFileDialog1.ShowDialog() = DialogResult.OK Then
+            TextBoxPercorsoImmagine.Text = OpenFileDialog1.FileName
+            TextBoxNomeImmagine.Text = IO.Path.GetFileName(OpenFileDialog1.FileName)
+            Try
+                PictureBoxTemp.Load(OpenFileDialog1.FileName)
+            Catch ex As Exception
+                PictureBoxTemp.Image = PictureBoxTemp.InitialImage
+            End Try
+        End If
+    End Sub
+
+    ' Carica Immagine: the picture goes by FTP to the shop's upload folder (images/com_hikashop/upload,
+    ' where the image list reads it from) and becomes an image of the product selected online.
+    Private Sub Button6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button6.Click
+        Principale.Audio("Click")
+        If PictureBoxCollegamento.BackColor = Color.Red Then
+            MsgBox("La Connessione non è attiva!", MsgBoxStyle.Exclamation)
+            Exit Sub
+        End If
+        If TextBox6.Text = "" Or TextBoxPercorsoImmagine.Text = "" Then
+            MsgBox("Selezionare un prodotto online e un'immagine!", MsgBoxStyle.Exclamation)
+            Exit Sub
+        End If
+        Dim objConnection2 As New MySql.Data.MySqlClient.MySqlConnection("Data Source=" & TextBoxDBHost.Text & ";Database=" & TextBoxDBName.Text & ";User=" & TextBoxDBUser.Text & ";Password=" & TextBoxDBPass.Text & ";Connect Timeout=5;")
+        Try
+            Dim Invio As Net.FtpWebRequest = Net.WebRequest.Create("ftp://" & TextBoxFTPhost.Text & ":" & TextBoxFTPporta.Text & "/images/com_hikashop/upload/" & TextBoxNomeImmagine.Text)
+            Invio.Method = Net.WebRequestMethods.Ftp.UploadFile
+            Invio.Credentials = New Net.NetworkCredential(TextBoxFTPuser.Text, TextBoxFTPpass.Text)
+            Dim Dati() As Byte = IO.File.ReadAllBytes(TextBoxPercorsoImmagine.Text)
+            Using Flusso As IO.Stream = Invio.GetRequestStream()
+                Flusso.Write(Dati, 0, Dati.Length)
+            End Using
+            Invio.GetResponse().Close()
+            objConnection2.Open()
+            Dim comm As New MySql.Data.MySqlClient.MySqlCommand("INSERT INTO " & TabellaShop("hikashop_file") & " (file_name,file_path,file_type,file_ref_id) VALUES (@nome,@nome,'product',@idprodotto)", objConnection2)
+            comm.Parameters.AddWithValue("@nome", TextBoxNomeImmagine.Text)
+            comm.Parameters.AddWithValue("@idprodotto", DataGridViewOnline.Item(0, DataGridViewOnline.CurrentRow.Index).Value)
+            comm.ExecuteNonQuery()
+            objConnection2.Close()
+            MsgBox("Immagine caricata.", MsgBoxStyle.Information)
+            TextBoxPercorsoImmagine.Text = ""
+            TextBoxNomeImmagine.Text = ""
+            PictureBoxTemp.Image = PictureBoxTemp.InitialImage
+        Catch ex As Exception
+            If objConnection2.State = ConnectionState.Open Then objConnection2.Close()
+            MsgBox("Caricamento dell'immagine non riuscito!" & vbNewLine & ex.Message, MsgBoxStyle.Critical)
+        End Try
+    End Sub
 End Class

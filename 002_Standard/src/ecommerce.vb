@@ -339,7 +339,8 @@ Partial Public Class ecommerce
 
             Next
             Tappo2.Close()
-            ComboBoxNomeMag.SelectedIndex = ComboBoxNomeMag.SelectionStart
+            ' The 'ecommerce' warehouse goes to its own boxes: the list may hold no other.
+            If ComboBoxNomeMag.Items.Count > 0 Then ComboBoxNomeMag.SelectedIndex = ComboBoxNomeMag.SelectionStart
         Else
             ComboBoxNomeMag.Enabled = False
             ComboBoxNomeMag.Text = "Nessun magazzino"
