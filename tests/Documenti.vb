@@ -1,0 +1,586 @@
+Imports System.IO
+Imports System.Text
+Imports System.Threading
+Imports MySql.Data.MySqlClient
+Imports NUnit.Framework
+
+' The delivery notes (Contabilità > DDT), quotes and orders (Ordinazioni&Preventivi), each job started
+' from its menu item with the administrator logged in, worked through the form's own controls, on the
+' Access files and, for the z twins, on MariaDB after the switch through ServerRemoto.
+<TestFixture>
+Public Class Documenti
+
+    <Test>
+    Public Sub EmettiDDTScriveIlDocumentoEStampaDueCopie()
+        EmettiDDT(False)
+    End Sub
+
+    <Test>
+    Public Sub zEmettiDDTScriveIlDocumentoSuMariaDB()
+        EmettiDDT(True)
+    End Sub
+
+    Private Shared Sub EmettiDDT(ByVal remota As Boolean)
+        Dim cartella As String = Stampante()
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Inizia(messaggi, remota)
+        Try
+            Dim ddt As Form = Emetti(principale, "EmettiToolStripMenuItem", If(remota, "zInsDDT", "InsDDT"))
+            Assert.AreEqual({"DDT emesso", "Si desidera stampare 2 copie del DDT appena emesso?"}, messaggi.ToArray())
+            Assert.AreEqual("2", Casella(ddt, "TextBox1").Text)
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual("1|" & Now.Year & "|Contanti|Riparazione", Leggi(remota, "SELECT Numero,Anno,Pagamento,nota01 FROM DDT"))
+        Assert.AreEqual("Lenti Srl|Bianchi|Mario|Roma", Leggi(remota, "SELECT RagSociale,Cognome,Nome,Città FROM ClienteDDT"))
+        Assert.AreEqual("Montatura|2|50|0" & vbLf & "Astuccio|1|5|0", Leggi(remota, "SELECT Descrizione,Quantità,PrezzoUni,CAST(ROUND(AliquotaIVA*100) AS INTEGER) FROM ContenutoDDT ORDER BY ID"))
+        Assert.GreaterOrEqual(Pdf(cartella, 2).Length, 2)
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+    End Sub
+
+    <Test>
+    Public Sub ModificaDDTRiscriveRigheEDatiDelTrasporto()
+        ModificaDDT(False)
+    End Sub
+
+    <Test>
+    Public Sub zModificaDDTRiscriveRigheEDatiDelTrasporto()
+        ModificaDDT(True)
+    End Sub
+
+    Private Shared Sub ModificaDDT(ByVal remota As Boolean)
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Inizia(messaggi, remota)
+        Try
+            Emetti(principale, "EmettiToolStripMenuItem", If(remota, "zInsDDT", "InsDDT"))
+            messaggi.Clear()
+            Premi(principale, "ModificaToolStripMenuItem")
+            Dim ddt As Form = Carica(If(remota, "zModDDT", "ModDDT"))
+            Assert.AreEqual("Bianchi", Casella(ddt, "TextBox19").Text)
+            Assert.AreEqual(2, CType(Casella(ddt, "DataGridView1"), DataGridView).RowCount)
+            Scegli(ddt, "ComboBox8", 0)
+            Riga(ddt, "3", "Lenti", "20,00", "4")
+            Casella(ddt, "TextBox23").Text = "Sostituzione"
+            Clic(ddt, "Button6")
+            Assert.AreEqual({"IL DDT sarà emessa con i dati visualizzati.", "DDT modificato"}, messaggi.ToArray())
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual("Verdi|Luigi|Milano", Leggi(remota, "SELECT Cognome,Nome,Città FROM ClienteDDT"))
+        Assert.AreEqual("Montatura|2" & vbLf & "Astuccio|1" & vbLf & "Lenti|3", Leggi(remota, "SELECT Descrizione,Quantità FROM ContenutoDDT ORDER BY ID"))
+        Assert.AreEqual("Sostituzione", Leggi(remota, "SELECT CampoA2 FROM Table02"))
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+    End Sub
+
+    <Test>
+    Public Sub CancellaDDTLoTogliePerNumeroEAnno()
+        CancellaDDT(False)
+    End Sub
+
+    <Test>
+    Public Sub zCancellaDDTLoTogliePerNumeroEAnno()
+        CancellaDDT(True)
+    End Sub
+
+    Private Shared Sub CancellaDDT(ByVal remota As Boolean)
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Inizia(messaggi, remota)
+        Try
+            Emetti(principale, "EmettiToolStripMenuItem", If(remota, "zInsDDT", "InsDDT"))
+            messaggi.Clear()
+            Premi(principale, "CancellaToolStripMenuItem")
+            Dim ddt As Form = Carica(If(remota, "zDelDDT", "DelDDT"))
+            Assert.AreEqual("Lenti Srl", Casella(ddt, "TextBox20").Text)
+            Clic(ddt, "Button6")
+            Assert.AreEqual({"Eliminare il DDT N°1 dell'anno " & Now.Year & " ?", "DDT eliminato"}, messaggi.ToArray())
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual("0|0|0", Leggi(remota, "SELECT (SELECT count(*) FROM DDT),(SELECT count(*) FROM ContenutoDDT),(SELECT count(*) FROM Table02)"))
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+    End Sub
+
+    <Test>
+    Public Sub ListaDDTMostraIlDocumentoEGeneraLaFattura()
+        ListaDDT(False)
+    End Sub
+
+    <Test>
+    Public Sub zListaDDTMostraIlDocumentoEGeneraLaFattura()
+        ListaDDT(True)
+    End Sub
+
+    Private Shared Sub ListaDDT(ByVal remota As Boolean)
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Inizia(messaggi, remota)
+        Try
+            Emetti(principale, "EmettiToolStripMenuItem", If(remota, "zInsDDT", "InsDDT"))
+            messaggi.Clear()
+            Premi(principale, "ListaToolStripMenuItem")
+            Dim lista As Form = Modulo(If(remota, "zVisualDDT", "VisualDDT"))
+            Elenco(lista, "Bianchi Mario")
+            Clic(lista, "Button2")
+            Dim fattura As Form = Modulo(If(remota, "zInsFattura", "InsFattura"))
+            Assert.IsTrue(fattura.Visible)
+            Assert.AreEqual("Bianchi", Casella(fattura, "TextBox19").Text)
+            Dim righe As DataGridView = Casella(fattura, "DataGridView1")
+            Assert.AreEqual("Montatura|Astuccio", String.Join("|", righe.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells(3).Value)))
+            StringAssert.StartsWith("Dati trasportati da DDT a FATTURA.", messaggi.Last())
+        Finally
+            Esci(principale)
+        End Try
+        ' The invoice form's own start is its area's; the list logs nothing.
+        Dim registro As String = Path.Combine(Application.StartupPath, "Error.log")
+        Assert.IsFalse(File.Exists(registro) AndAlso File.ReadAllText(registro).Contains("in Form " & If(remota, "zVisualDDT", "VisualDDT") & " "), "Error.log")
+    End Sub
+
+    <Test>
+    Public Sub NuovoPreventivoScriveIlDocumentoEStampaDueCopie()
+        NuovoPreventivo(False)
+    End Sub
+
+    <Test>
+    Public Sub zNuovoPreventivoScriveIlDocumentoSuMariaDB()
+        NuovoPreventivo(True)
+    End Sub
+
+    Private Shared Sub NuovoPreventivo(ByVal remota As Boolean)
+        Dim cartella As String = Stampante()
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Inizia(messaggi, remota)
+        Try
+            Dim preventivo As Form = Emetti(principale, "ToolStripMenuItem42", If(remota, "zInsPreventivo", "InsPreventivo"), "Rossi", "60")
+            Assert.AreEqual({"Preventivo emesso", "Si desidera stampare 2 copie del preventivo appena emesso?"}, messaggi.ToArray())
+            Assert.AreEqual("2", Casella(preventivo, "TextBox1").Text)
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual("1|" & Now.Year, Leggi(remota, "SELECT Numero,Anno FROM Preventivi"))
+        Assert.AreEqual("Rossi|Anna", Leggi(remota, "SELECT Cognome,Nome FROM ClientePreventivo"))
+        Assert.AreEqual("Montatura|2|50|22" & vbLf & "Astuccio|1|5|4", Leggi(remota, "SELECT Descrizione,Quantità,PrezzoUni,CAST(ROUND(AliquotaIVA*100) AS INTEGER) FROM ContenutoPreventivo ORDER BY ID"))
+        Assert.GreaterOrEqual(Pdf(cartella, 2).Length, 2)
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+    End Sub
+
+    <Test>
+    Public Sub RevisionaPreventivoRiscriveClienteERighe()
+        RevisionaPreventivo(False)
+    End Sub
+
+    <Test>
+    Public Sub zRevisionaPreventivoRiscriveClienteERighe()
+        RevisionaPreventivo(True)
+    End Sub
+
+    Private Shared Sub RevisionaPreventivo(ByVal remota As Boolean)
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Inizia(messaggi, remota)
+        Try
+            Emetti(principale, "ToolStripMenuItem42", If(remota, "zInsPreventivo", "InsPreventivo"), "Rossi", "60")
+            messaggi.Clear()
+            Premi(principale, "ToolStripMenuItem43")
+            Dim preventivo As Form = Carica(If(remota, "zModPreventivo", "ModPreventivo"))
+            Assert.AreEqual("Rossi", Casella(preventivo, "TextBox19").Text)
+            Assert.AreEqual(2, CType(Casella(preventivo, "DataGridView1"), DataGridView).RowCount)
+            Scegli(preventivo, "ComboBox8", 0)
+            Riga(preventivo, "3", "Lenti", "20,00", "22")
+            Clic(preventivo, "Button6")
+            Assert.AreEqual({"Il preventivo sarà emessa con i dati visualizzati del destinatario.", "Preventivo modificato"}, messaggi.ToArray())
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual("Neri|Paolo", Leggi(remota, "SELECT Cognome,Nome FROM ClientePreventivo"))
+        Assert.AreEqual("Montatura|2" & vbLf & "Astuccio|1" & vbLf & "Lenti|3", Leggi(remota, "SELECT Descrizione,Quantità FROM ContenutoPreventivo ORDER BY ID"))
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+    End Sub
+
+    <Test>
+    Public Sub CancellaPreventivoLoTogliePerNumeroEAnno()
+        CancellaPreventivo(False)
+    End Sub
+
+    <Test>
+    Public Sub zCancellaPreventivoLoTogliePerNumeroEAnno()
+        CancellaPreventivo(True)
+    End Sub
+
+    Private Shared Sub CancellaPreventivo(ByVal remota As Boolean)
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Inizia(messaggi, remota)
+        Try
+            Emetti(principale, "ToolStripMenuItem42", If(remota, "zInsPreventivo", "InsPreventivo"), "Rossi", "60")
+            messaggi.Clear()
+            Premi(principale, "ToolStripMenuItem44")
+            Dim preventivo As Form = Carica(If(remota, "zDelPreventivo", "DelPreventivo"))
+            Assert.AreEqual("Rossi", Casella(preventivo, "TextBox19").Text)
+            Clic(preventivo, "Button6")
+            Assert.AreEqual({"Eliminare il preventivo N°1 dell'anno " & Now.Year & " ?", "Preventivo eliminato"}, messaggi.ToArray())
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual("0|0", Leggi(remota, "SELECT (SELECT count(*) FROM Preventivi),(SELECT count(*) FROM ContenutoPreventivo)"))
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+    End Sub
+
+    <Test>
+    Public Sub ListaPreventiviMostraIlDocumento()
+        ListaPreventivi(False)
+    End Sub
+
+    <Test>
+    Public Sub zListaPreventiviMostraIlDocumento()
+        ListaPreventivi(True)
+    End Sub
+
+    Private Shared Sub ListaPreventivi(ByVal remota As Boolean)
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Inizia(messaggi, remota)
+        Try
+            Emetti(principale, "ToolStripMenuItem42", If(remota, "zInsPreventivo", "InsPreventivo"), "Rossi", "60")
+            messaggi.Clear()
+            Premi(principale, "ToolStripMenuItem45")
+            Dim lista As Form = Modulo(If(remota, "zVisualPreventivo", "VisualPreventivo"))
+            Elenco(lista, "Rossi Anna")
+            Assert.IsEmpty(messaggi)
+        Finally
+            Esci(principale)
+        End Try
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+    End Sub
+
+    <Test>
+    Public Sub NuovaOrdinazioneScriveIlDocumentoELaMerceOrdinata()
+        NuovaOrdinazione(False)
+    End Sub
+
+    <Test>
+    Public Sub zNuovaOrdinazioneScriveIlDocumentoELaMerceOrdinata()
+        NuovaOrdinazione(True)
+    End Sub
+
+    Private Shared Sub NuovaOrdinazione(ByVal remota As Boolean)
+        Dim cartella As String = Stampante()
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Inizia(messaggi, remota)
+        Try
+            Dim ordine As Form = Emetti(principale, "NuovaOrdinazioneToolStripMenuItem", If(remota, "zInsOrdinazione", "InsOrdinazione"), nota:="60", confermata:=True)
+            Assert.AreEqual({"Ordinazione salvata", "Si desidera stampare 2 copie dell'ordinazione appena emessa?"}, messaggi.ToArray())
+            Assert.AreEqual("2", Casella(ordine, "TextBox1").Text)
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual("1|" & Now.Year & "|60|SI", Leggi(remota, "SELECT Numero,Anno,Validita,Confermato FROM Ordinazioni"))
+        Assert.AreEqual("Lenti Srl|Bianchi|Mario", Leggi(remota, "SELECT RagSociale,Cognome,Nome FROM ClienteOrdinazione"))
+        Assert.AreEqual("Montatura|2" & vbLf & "Astuccio|1", Leggi(remota, "SELECT Descrizione,Quantità FROM ContenutoOrdinazione ORDER BY ID"))
+        Assert.AreEqual("Montatura|2|NO" & vbLf & "Astuccio|1|NO", Leggi(remota, "SELECT Descrizione,Qta,Consegnata FROM MerceOrdinata ORDER BY ID"))
+        Assert.GreaterOrEqual(Pdf(cartella, 2).Length, 2)
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+    End Sub
+
+    <Test>
+    Public Sub RevisionaOrdinazioneRiscriveFornitoreRigheEMerceOrdinata()
+        RevisionaOrdinazione(False)
+    End Sub
+
+    <Test>
+    Public Sub zRevisionaOrdinazioneRiscriveFornitoreRigheEMerceOrdinata()
+        RevisionaOrdinazione(True)
+    End Sub
+
+    Private Shared Sub RevisionaOrdinazione(ByVal remota As Boolean)
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Inizia(messaggi, remota)
+        Try
+            Emetti(principale, "NuovaOrdinazioneToolStripMenuItem", If(remota, "zInsOrdinazione", "InsOrdinazione"), nota:="60", confermata:=True)
+            messaggi.Clear()
+            Premi(principale, "ToolStripMenuItem58")
+            Dim ordine As Form = Carica(If(remota, "zRevOrdinazione", "RevOrdinazione"))
+            Assert.AreEqual("Bianchi", Casella(ordine, "TextBox19").Text)
+            Assert.IsTrue(CType(Casella(ordine, "CheckBox4"), CheckBox).Checked)
+            Assert.AreEqual(2, CType(Casella(ordine, "DataGridView1"), DataGridView).RowCount)
+            Scegli(ordine, "ComboBox8", 0)
+            Riga(ordine, "3", "Lenti", "20,00", "22")
+            Clic(ordine, "Button6")
+            Assert.AreEqual({"L'Ordinazione sarà emessa con i dati visualizzati del destinatario.", "Ordinazione modificata"}, messaggi.ToArray())
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual("Verdi|Luigi", Leggi(remota, "SELECT Cognome,Nome FROM ClienteOrdinazione"))
+        Assert.AreEqual("Montatura|2" & vbLf & "Astuccio|1" & vbLf & "Lenti|3", Leggi(remota, "SELECT Descrizione,Quantità FROM ContenutoOrdinazione ORDER BY ID"))
+        Assert.AreEqual("Montatura|2" & vbLf & "Astuccio|1" & vbLf & "Lenti|3", Leggi(remota, "SELECT Descrizione,Qta FROM MerceOrdinata ORDER BY ID"))
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+    End Sub
+
+    <Test>
+    Public Sub CancellaOrdinazioneLaTogliePerNumeroEAnno()
+        CancellaOrdinazione(False)
+    End Sub
+
+    <Test>
+    Public Sub zCancellaOrdinazioneLaTogliePerNumeroEAnno()
+        CancellaOrdinazione(True)
+    End Sub
+
+    Private Shared Sub CancellaOrdinazione(ByVal remota As Boolean)
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Inizia(messaggi, remota)
+        Try
+            Emetti(principale, "NuovaOrdinazioneToolStripMenuItem", If(remota, "zInsOrdinazione", "InsOrdinazione"), nota:="60")
+            messaggi.Clear()
+            Premi(principale, "ToolStripMenuItem59")
+            Dim ordine As Form = Carica(If(remota, "zDelOrdinazione", "DelOrdinazione"))
+            Assert.AreEqual("Bianchi", Casella(ordine, "TextBox19").Text)
+            Clic(ordine, "Button6")
+            Assert.AreEqual({"Eliminare l'ordinazione N°1 dell'anno " & Now.Year & " ?", "Ordinazione eliminata"}, messaggi.ToArray())
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual("0|0", Leggi(remota, "SELECT (SELECT count(*) FROM Ordinazioni),(SELECT count(*) FROM ContenutoOrdinazione)"))
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+    End Sub
+
+    <Test>
+    Public Sub ListaOrdinazioniMostraLOrdineELoInviaPerMail()
+        ListaOrdinazioni(False)
+    End Sub
+
+    <Test>
+    Public Sub zListaOrdinazioniMostraLOrdineELoInviaPerMail()
+        ListaOrdinazioni(True)
+    End Sub
+
+    ' The order mailed to its supplier from the list (Button19, ScriviMail2) reaches the SMTP
+    ' stand-in on port 25, which the mail settings (SMTP, DatiMail) point at.
+    Private Shared Sub ListaOrdinazioni(ByVal remota As Boolean)
+        Dim posta As String = Path.Combine(Application.StartupPath, "Posta")
+        If Directory.Exists(posta) Then Directory.Delete(posta, True)
+        Dim smtp As Process = Process.Start(New ProcessStartInfo("mono", """" & Path.Combine(Application.StartupPath, "Smtp.exe") & """ 25 """ & posta & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        smtp.StandardOutput.ReadLine() ' listening
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Inizia(messaggi, remota)
+        Try
+            Leggi(remota, "INSERT INTO SMTP (ID,SMTP) VALUES (0,'127.0.0.1'); INSERT INTO DatiMail (ID,Mail,Mittente) VALUES (0,'negozio@ottica.example','Ottica Prova');")
+            Emetti(principale, "NuovaOrdinazioneToolStripMenuItem", If(remota, "zInsOrdinazione", "InsOrdinazione"), nota:="60", confermata:=True)
+            messaggi.Clear()
+            Premi(principale, "ToolStripMenuItem60")
+            Dim lista As Form = Modulo(If(remota, "zVisualOrdinazione", "VisualOrdinazione"))
+            Elenco(lista, "Bianchi Mario")
+            Assert.IsTrue(CType(Casella(lista, "CheckBox4"), CheckBox).Checked)
+            Dim fornitori As ComboBox = Casella(lista, "ComboBox11")
+            Scegli(lista, "ComboBox11", fornitori.Items.IndexOf("Lenti Srl"))
+            Clic(lista, "Button19")
+            Dim mail As Form = Modulo(If(remota, "zScriviMail2", "ScriviMail2"))
+            Assert.AreEqual("ordini@lenti.example", Casella(mail, "TextBox4").Text)
+            Casella(mail, "TextBox6").Text = "Ordine 1"
+            Clic(mail, "Button1")
+            AttendiLavoro(Casella(mail, "BackgroundWorker1"), 300)
+        Finally
+            Esci(principale)
+            smtp.Kill()
+        End Try
+        Dim eml As String() = Directory.GetFiles(posta, "*.eml")
+        Assert.AreEqual(1, eml.Length, String.Join(" / ", messaggi))
+        StringAssert.Contains("To: ordini@lenti.example", File.ReadAllText(eml(0)))
+        StringAssert.Contains("Subject: Ordine 1", File.ReadAllText(eml(0)))
+        Dim registro As String = Path.Combine(Application.StartupPath, "Error.log")
+        Assert.IsFalse(File.Exists(registro) AndAlso File.ReadAllText(registro).Contains("in Form " & If(remota, "zVisualOrdinazione", "VisualOrdinazione") & " "), "Error.log")
+    End Sub
+
+    <Test>
+    Public Sub ListaOrdinazioniMostraUnOrdineSenzaRighe()
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Inizia(messaggi, False)
+        Try
+            Sqlite("Database.mdb", "INSERT INTO Ordinazioni (Numero,Giorno,Mese,Anno,Pagamento,Validita,Confermato,Consegnata,GiorniConsegna) VALUES (1,1,1," & Now.Year & ",'Contanti','60','NO',0,0);" &
+                   "INSERT INTO ClienteOrdinazione (Fattura,RagSociale,Cognome,Nome,Intestazione) VALUES (1,'Lenti Srl','Bianchi','Mario','CN');")
+            Premi(principale, "ToolStripMenuItem60")
+            Dim lista As Form = Modulo("VisualOrdinazione")
+            Clicca(Casella(lista, "DataGridView4"), 0)
+            Assert.AreEqual("Bianchi", Casella(lista, "TextBox19").Text)
+            Assert.AreEqual(0, CType(Casella(lista, "DataGridView1"), DataGridView).RowCount)
+            Assert.IsEmpty(messaggi)
+        Finally
+            Esci(principale)
+        End Try
+    End Sub
+
+    <Test>
+    Public Sub MerceOrdinataElencaLaMerceDellOrdineESegnaLaConsegna()
+        MerceOrdinata(False)
+    End Sub
+
+    <Test>
+    Public Sub zMerceOrdinataElencaLaMerceDellOrdineESegnaLaConsegna()
+        MerceOrdinata(True)
+    End Sub
+
+    Private Shared Sub MerceOrdinata(ByVal remota As Boolean)
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Inizia(messaggi, remota)
+        Try
+            Emetti(principale, "NuovaOrdinazioneToolStripMenuItem", If(remota, "zInsOrdinazione", "InsOrdinazione"), nota:="60", confermata:=True)
+            messaggi.Clear()
+            Premi(principale, "MerceOrdinataToolStripMenuItem")
+            Dim merce As Form = Modulo(If(remota, "zMerceOrdinata", "MerceOrdinata"))
+            Dim griglia As DataGridView = Casella(merce, "DataGridView1")
+            Dim oggi As String = Now.ToString("dd/MM/yyyy")
+            Dim righe As Func(Of String) = Function() String.Join(vbLf, griglia.Rows.Cast(Of DataGridViewRow).Select(Function(r) String.Join("|", r.Cells.Cast(Of DataGridViewCell).Select(Function(c) c.Value))))
+            Assert.AreEqual(String.Join(vbLf, {"1/" & Now.Year & "|Lenti Srl|Montatura|2|" & oggi & "|" & oggi & "|NO", "1/" & Now.Year & "|Lenti Srl|Astuccio|1|" & oggi & "|" & oggi & "|NO"}), righe())
+            griglia.CurrentCell = griglia.Rows(1).Cells(0)
+            Clic(merce, "Button1")
+            StringAssert.EndsWith("|Montatura|2|" & oggi & "|" & oggi & "|NO" & vbLf & "1/" & Now.Year & "|Lenti Srl|Astuccio|1|" & oggi & "|" & oggi & "|SI", righe())
+            Assert.IsEmpty(messaggi)
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual("Montatura|NO" & vbLf & "Astuccio|SI", Leggi(remota, "SELECT Descrizione,Consegnata FROM MerceOrdinata ORDER BY ID"))
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+    End Sub
+
+    ' The program started and logged in (Accedi), switched to MariaDB where remota, with the data of
+    ' Anagrafiche on the storage in use; the messages shown so far are dropped.
+    Private Shared Function Inizia(ByVal messaggi As List(Of String), ByVal remota As Boolean) As Form
+        Dim principale As Form = Accedi(messaggi)
+        If remota Then PassaAMySql(principale)
+        Anagrafiche(remota)
+        messaggi.Clear()
+        Return principale
+    End Function
+
+    ' The form opened by the menu item just pressed, with the first document of the shop's first
+    ' year and month picked in its lists (anno, mese, numero), as the user picks them.
+    Private Shared Function Carica(ByVal nome As String) As Form
+        Dim documento As Form = Modulo(nome)
+        Scegli(documento, "ComboBox1", 0)
+        Scegli(documento, "ComboBox9", 0)
+        Scegli(documento, "ComboBox7", 0)
+        Return documento
+    End Function
+
+    ' A document emitted through the Ins form that the menu item voce opens: the second name of its
+    ' list (whose surname is cognome), the first payment, two rows (2 Montatura at 50,00 and 22%, 1 Astuccio at 5,00 and
+    ' 4%, where the form shows the VAT), the note (a DDT's reason, the validity in days of a quote
+    ' or an order), an order confirmed where confermata, then EMETTI (Button6). The form is returned.
+    Private Shared Function Emetti(ByVal principale As Form, ByVal voce As String, ByVal nome As String, Optional ByVal cognome As String = "Bianchi", Optional ByVal nota As String = "Riparazione", Optional ByVal confermata As Boolean = False) As Form
+        Premi(principale, voce)
+        Dim documento As Form = Modulo(nome)
+        Scegli(documento, "ComboBox1", 1)
+        Assert.AreEqual(cognome, Casella(documento, "TextBox19").Text)
+        Scegli(documento, "ComboBox4", 0)
+        Riga(documento, "2", "Montatura", "50,00", "22")
+        Riga(documento, "1", "Astuccio", "5,00", "4")
+        Casella(documento, "TextBox23").Text = nota
+        If confermata Then CType(Casella(documento, "CheckBox4"), CheckBox).Checked = True
+        Clic(documento, "Button6")
+        Return documento
+    End Function
+
+    ' The rows that sql gives on the Access file, or on the remote database where remota, as
+    ' sqlite3 prints them (fields joined by |, rows by line feeds).
+    Private Shared Function Leggi(ByVal remota As Boolean, ByVal sql As String) As String
+        If Not remota Then Return Sqlite("Database.mdb", sql)
+        Dim righe As New List(Of String)
+        Using cn As New MySqlConnection(Server)
+            cn.Open()
+            Using r As MySqlDataReader = New MySqlCommand(sql, cn).ExecuteReader()
+                While r.Read()
+                    righe.Add(String.Join("|", Enumerable.Range(0, r.FieldCount).Select(Function(i) Convert.ToString(r(i), Globalization.CultureInfo.InvariantCulture))))
+                End While
+            End Using
+        End Using
+        Return String.Join(vbLf, righe)
+    End Function
+
+    Private Const Server As String = "Data Source=127.0.0.1;Database=contabilita;User=ottica;Password=ottica;"
+
+    ' Two suppliers, two clients, a unit, a payment and the shop's header of each document, on the
+    ' Access file or on the remote database.
+    Private Shared Sub Anagrafiche(ByVal remota As Boolean)
+        Dim sql As String = "INSERT INTO Fornitori (RagioneSociale,Cognome,Nome,ResCitta,Mail1) VALUES ('Lenti Srl','Bianchi','Mario','Roma','ordini@lenti.example'),('','Verdi','Luigi','Milano','');" &
+               "INSERT INTO Anagrafica (RagioneSociale,Cognome,Nome) VALUES ('','Rossi','Anna'),('','Neri','Paolo');" &
+               "INSERT INTO Misura (Nome) VALUES ('Pz'); INSERT INTO Pagamento (Nome) VALUES ('Contanti');" &
+               String.Concat({"DatiDDT", "DatiPreventivi", "DatiOrdinazione", "DatiFatture"}.Select(Function(t) "INSERT INTO " & t & " (ID,Nome,Via,N,CAP,Citta,Stato,Piva,CF,Reg,Logo) VALUES (0,'Ottica Prova','Via Roma','1','00100','Roma','Italia','01234567890','','','');"))
+        Leggi(remota, sql)
+    End Sub
+
+    ' The item at indice of the form's list picked, as the user picks it: Windows raises
+    ' SelectedIndexChanged also when the item picked is the one already selected.
+    Private Shared Sub Scegli(ByVal form As Form, ByVal lista As String, ByVal indice As Integer)
+        Dim combo As ComboBox = Casella(form, lista)
+        If combo.SelectedIndex <> indice Then
+            combo.SelectedIndex = indice
+        Else
+            GetType(ComboBox).GetMethod("OnSelectedIndexChanged", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(combo, {EventArgs.Empty})
+        End If
+    End Sub
+
+    ' The list form (DataGridView4) shows the one document, number 1 of this year made out to
+    ' destinatario; a click on it loads it: its surname and its two rows.
+    Private Shared Sub Elenco(ByVal lista As Form, ByVal destinatario As String)
+        Dim griglia As DataGridView = Casella(lista, "DataGridView4")
+        Assert.AreEqual(1, griglia.RowCount)
+        Assert.AreEqual(Now.Year & "|1|" & destinatario, String.Join("|", griglia.Rows(0).Cells(0).Value, griglia.Rows(0).Cells(3).Value, griglia.Rows(0).Cells(4).Value))
+        Clicca(griglia, 0)
+        Assert.AreEqual(destinatario.Split(" "c)(0), Casella(lista, "TextBox19").Text)
+        Assert.AreEqual(2, CType(Casella(lista, "DataGridView1"), DataGridView).RowCount)
+    End Sub
+
+    ' A row of the grid clicked with the left button, as the user clicks it.
+    Private Shared Sub Clicca(ByVal griglia As DataGridView, ByVal riga As Integer)
+        griglia.CurrentCell = griglia.Rows(riga).Cells(0)
+        GetType(Control).GetMethod("OnMouseClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(griglia, {New MouseEventArgs(MouseButtons.Left, 1, 10, 10, 0)})
+    End Sub
+
+    ' A button of the form pressed.
+    Private Shared Sub Clic(ByVal form As Form, ByVal pulsante As String)
+        Dim b As Button = Casella(form, pulsante)
+        Assert.IsTrue(b.Enabled AndAlso b.Visible, pulsante)
+        b.PerformClick()
+    End Sub
+
+    ' One row typed into the document's row boxes (quantity, description, unit price, and the VAT
+    ' and no discount where the form shows them) with the first unit of measure, then "Inserisci
+    ' riga".
+    Private Shared Sub Riga(ByVal form As Form, ByVal quantita As String, ByVal descrizione As String, ByVal prezzo As String, ByVal iva As String)
+        Scegli(form, "ComboBox2", 0)
+        Casella(form, "TextBox10").Text = quantita
+        Casella(form, "TextBox11").Text = descrizione
+        Casella(form, "TextBox12").Text = prezzo
+        Dim aliquote As ComboBox = Casella(form, "ComboBox3")
+        If aliquote.Visible Then aliquote.SelectedIndex = aliquote.Items.Cast(Of Object).Select(Function(v) v.ToString()).ToList().IndexOf(iva)
+        Dim sconto As TextBox = Casella(form, "TextBox14")
+        If sconto.Visible Then sconto.Text = "0,00"
+        Clic(form, "Button5")
+    End Sub
+
+    ' The cups-pdf printer set up to write its PDFs in a fresh folder, which is returned, once the
+    ' jobs still queued (the copies an earlier test printed) have gone out (a minute at most).
+    Private Shared Function Stampante() As String
+        For i As Integer = 1 To 300
+            Using p As Process = Process.Start(New ProcessStartInfo("lpstat", "-o") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+                Dim coda As String = p.StandardOutput.ReadToEnd()
+                p.WaitForExit()
+                If coda.Trim() = "" Then Exit For
+            End Using
+            Thread.Sleep(200)
+        Next
+        Dim cartella As String = Path.Combine(Application.StartupPath, "Stampe")
+        If Directory.Exists(cartella) Then Directory.Delete(cartella, True)
+        EseguiStub("print", "setup", """" & cartella & """")
+        Return cartella
+    End Function
+
+    ' The PDFs in the printer's folder, once there are quanti of them (a minute at most). The
+    ' printer is the machine's: a job of another program may land there too.
+    Private Shared Function Pdf(ByVal cartella As String, ByVal quanti As Integer) As String()
+        Dim file As String() = {}
+        For i As Integer = 1 To 300
+            file = Directory.GetFiles(cartella, "*.pdf", SearchOption.AllDirectories)
+            If file.Length >= quanti Then Exit For
+            Thread.Sleep(200)
+        Next
+        Thread.Sleep(500)
+        Return file
+    End Function
+
+End Class

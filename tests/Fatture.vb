@@ -1,0 +1,779 @@
+Imports System.IO
+Imports MySql.Data.MySqlClient
+Imports NUnit.Framework
+
+' Invoices, received invoices, receipts and the numbers and dates of documents (Contabilità), each
+' job opened from its menu item on the Access files, and its z twin on MariaDB after the switch made
+' through ServerRemoto's own code.
+<TestFixture>
+Public Class Fatture
+
+    Private Const Server As String = "Data Source=127.0.0.1;Database=contabilita;User=ottica;Password=ottica;"
+
+    <Test>
+    Public Sub InsFatturaElencaDueClientiEPrendeIlSecondo()
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Try
+            Sqlite("Database.mdb", DatiSocietari & DueClienti)
+            Premi(principale, "ToolStripMenuItem11")
+            Dim form As Form = Modulo("InsFattura")
+            Attendi(Function() form.Visible)
+            Dim clienti As ComboBox = Casella(form, "ComboBox1")
+            Assert.AreEqual({"Rossi Mario", "Verdi Anna"}, clienti.Items.Cast(Of Object).Select(Function(o) o.ToString()).ToArray())
+            clienti.SelectedIndex = 1
+            Assert.AreEqual("Verdi|Anna|VRDNNA", String.Join("|", {"TextBox19", "TextBox21", "TextBox9"}.Select(Function(n) Casella(form, n).Text)))
+            Assert.AreEqual(0, messaggi.Count, String.Join(" / ", messaggi))
+        Finally
+            Esci(principale)
+        End Try
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+    End Sub
+
+    <Test>
+    Public Sub zInsFatturaElencaDueClientiEPrendeIlSecondo()
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Try
+            PassaAMySql(principale)
+            Mysql(DatiSocietari & DueClienti)
+            messaggi.Clear()
+            Premi(principale, "ToolStripMenuItem11")
+            Dim form As Form = Modulo("zInsFattura")
+            Attendi(Function() form.Visible)
+            Dim clienti As ComboBox = Casella(form, "ComboBox1")
+            Assert.AreEqual({"Rossi Mario", "Verdi Anna"}, clienti.Items.Cast(Of Object).Select(Function(o) o.ToString()).ToArray())
+            clienti.SelectedIndex = 1
+            Assert.AreEqual("Verdi|Anna|VRDNNA", String.Join("|", {"TextBox19", "TextBox21", "TextBox9"}.Select(Function(n) Casella(form, n).Text)))
+            Assert.AreEqual(0, messaggi.Count, String.Join(" / ", messaggi))
+        Finally
+            Esci(principale)
+        End Try
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+    End Sub
+
+    ' Emetti Fattura: a client picked, rows added (Ricava IVA, Calcola %), one modified, the rows of a
+    ' first try cleared, the preview looked at, then EMETTI and its two copies printed.
+    <Test>
+    Public Sub InsFatturaEmetteEStampaUnaFatturaConDueRighe()
+        EmettiFattura(False)
+    End Sub
+
+    <Test>
+    Public Sub zInsFatturaEmetteEStampaUnaFatturaConDueRighe()
+        EmettiFattura(True)
+    End Sub
+
+    Private Sub EmettiFattura(ByVal remoto As Boolean)
+        Dim cartella As String = ""
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Dim anteprime As New List(Of String)
+        Dim timer As Timer = ChiudiAnteprime(anteprime)
+        Try
+            If remoto Then PassaAMySql(principale) : messaggi.Clear()
+            Scrivi(remoto, DatiSocietari & DueClienti & Tabelle)
+            Premi(principale, "ToolStripMenuItem11")
+            Dim form As Form = Modulo(If(remoto, "zInsFattura", "InsFattura"))
+            Attendi(Function() form.Visible)
+            Riga(form, "1", "Prova", "10", "22", "0")
+            Clic(form, "Button8") ' CANCELLA TUTTO
+            Assert.AreEqual(0, CType(Casella(form, "DataGridView1"), DataGridView).RowCount)
+            messaggi.Clear()
+            CType(Casella(form, "ComboBox1"), ComboBox).SelectedIndex = 1
+            Riga(form, "2", "Montatura", "122", "22", "0", "Button4") ' Ricava IVA: 122 lordo = 100 netto
+            Riga(form, "1", "Lente", "50", "22", "10", "Button9") ' Calcola %: 10% di 50 = 5
+            ' The first row modified: three frames instead of two.
+            Dim righe As DataGridView = Casella(form, "DataGridView1")
+            righe.CurrentCell = righe.Rows(0).Cells(3)
+            Invoca(righe, "OnCellClick", New DataGridViewCellEventArgs(3, 0))
+            Casella(form, "TextBox10").Text = "3"
+            Clic(form, "Button10")
+            Assert.AreEqual("300,00|366,00|50,00|54,90", String.Join("|", {righe.Rows(0).Cells(5).Value, righe.Rows(0).Cells(8).Value, righe.Rows(1).Cells(5).Value, righe.Rows(1).Cells(8).Value}))
+            CType(Casella(form, "ComboBox4"), ComboBox).SelectedIndex = 0
+            Clic(form, "Button7") ' ANTEPRIMA
+            cartella = Stampante()
+            Clic(form, "Button6") ' EMETTI
+            Assert.AreEqual({"Fattura emessa", "Si desidera stampare 2 copie della fattura appena emessa?"}, messaggi.Skip(1).ToArray())
+            StringAssert.EndsWith("La fattura sarà emessa con i dati visualizzati.", messaggi(0))
+            Assert.AreEqual(1, anteprime.Count)
+        Finally
+            timer.Stop()
+            Esci(principale)
+        End Try
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+        Assert.AreEqual("1|Contanti", Leggi(remoto, "SELECT Numero,Pagamento FROM Fatture"))
+        Assert.AreEqual("Verdi|Anna", Leggi(remoto, "SELECT Cognome,Nome FROM ClienteFattura"))
+        Assert.AreEqual("Montatura|3|100|0.22" & vbLf & "Lente|1|50|0.22", Leggi(remoto, "SELECT Descrizione,Quantità,PrezzoUni,AliquotaIVA FROM ContenutoFattura ORDER BY ID"))
+        Assert.AreEqual("1", Leggi(remoto, "SELECT count(*) FROM IvaFatture"))
+        Assert.AreEqual(2, Pdf(cartella, 2))
+    End Sub
+
+    ' Emetti Fattura IMMEDIATA: a row at 4% VAT (on the Access files tagged with the Sistema TS expense
+    ' type), the split payment row and a new number (their buttons stay locked in the demo and without
+    ' the Plus module, so their handlers are called as the buttons call them), then IMMEDIATA.
+    <Test>
+    Public Sub InsFatturaImmediataConTipologiaSpesaSplitPaymentENuovoNumero()
+        FatturaImmediata(False)
+    End Sub
+
+    <Test>
+    Public Sub zInsFatturaImmediataConSplitPaymentENuovoNumero()
+        FatturaImmediata(True)
+    End Sub
+
+    Private Sub FatturaImmediata(ByVal remoto As Boolean)
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Dim timer As Timer = RispondiInputBox("7")
+        Try
+            If remoto Then PassaAMySql(principale)
+            Scrivi(remoto, DatiSocietari & DueClienti & Tabelle)
+            messaggi.Clear()
+            Premi(principale, "ToolStripMenuItem11")
+            Dim form As Form = Modulo(If(remoto, "zInsFattura", "InsFattura"))
+            Attendi(Function() form.Visible)
+            CType(Casella(form, "ComboBox1"), ComboBox).SelectedIndex = 1
+            Riga(form, "1", "Occhiali", "100", "4", "0")
+            Chiama(form, "Button12_Click") ' Split payment
+            Chiama(form, "Button11_Click") ' Cambia numero
+            Assert.AreEqual("7", Casella(form, "TextBox1").Text)
+            CType(Casella(form, "ComboBox4"), ComboBox).SelectedIndex = 0
+            Clic(form, "Button2") ' IMMEDIATA
+            Assert.Contains("Fattura emessa", messaggi)
+            If Not remoto Then Assert.AreEqual("Impostare la riga di fattura come (AD) per l'invio al Sistema TS?", messaggi(0))
+        Finally
+            timer.Stop()
+            Esci(principale)
+        End Try
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+        Assert.AreEqual("7", Leggi(remoto, "SELECT Numero FROM Fatture"))
+        Assert.AreEqual(If(remoto, "Occhiali", "Occhiali (AD) ") & "|100|4" & vbLf & "IVA a Vs. carico ex art.17-ter,DPR n.633/72|0|0", Leggi(remoto, "SELECT Descrizione,PrezzoUni,CAST(ROUND(AliquotaIVA*100) AS INTEGER) FROM ContenutoFattura ORDER BY ID"))
+    End Sub
+
+    ' Modifica Fattura: invoice 1 of March 2025 picked by year, month and number, a row added and the
+    ' first row modified, the payment changed, the preview looked at, then MODIFICA.
+    <Test>
+    Public Sub ModFatturaModificaRigheEPagamento()
+        ModificaFattura(False)
+    End Sub
+
+    <Test>
+    Public Sub zModFatturaModificaRigheEPagamento()
+        ModificaFattura(True)
+    End Sub
+
+    Private Sub ModificaFattura(ByVal remoto As Boolean)
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Dim anteprime As New List(Of String)
+        Dim timer As Timer = ChiudiAnteprime(anteprime)
+        Try
+            If remoto Then PassaAMySql(principale)
+            Scrivi(remoto, DatiSocietari & DueClienti & Tabelle & UnaFattura)
+            messaggi.Clear()
+            Premi(principale, "ToolStripMenuItem3")
+            Dim form As Form = Modulo(If(remoto, "zModFattura", "ModFattura"))
+            Attendi(Function() form.Visible)
+            Scegli(form, "ComboBox1", "2025")
+            Scegli(form, "ComboBox9", "3")
+            Scegli(form, "ComboBox7", "1")
+            Dim righe As DataGridView = Casella(form, "DataGridView1")
+            Assert.AreEqual(1, righe.RowCount)
+            Assert.AreEqual("Verdi", Casella(form, "TextBox19").Text)
+            Riga(form, "1", "Astuccio", "10", "22", "0")
+            righe.CurrentCell = righe.Rows(0).Cells(3)
+            Invoca(righe, "OnCellClick", New DataGridViewCellEventArgs(3, 0))
+            Casella(form, "TextBox10").Text = "3"
+            Clic(form, "Button2") ' Modifica riga
+            Scegli(form, "ComboBox4", "Bonifico")
+            Clic(form, "Button7") ' ANTEPRIMA
+            Clic(form, "Button6") ' MODIFICA
+            Assert.AreEqual({"La fattura sarà emessa con i dati visualizzati del destinatario.", "Fattura modificata"}, messaggi.ToArray())
+            Assert.AreEqual(1, anteprime.Count)
+        Finally
+            timer.Stop()
+            Esci(principale)
+        End Try
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+        Assert.AreEqual("1|10|3|2025|Bonifico", Leggi(remoto, "SELECT Numero,Giorno,Mese,Anno,Pagamento FROM Fatture"))
+        Assert.AreEqual("Montatura|3|100" & vbLf & "Astuccio|1|10", Leggi(remoto, "SELECT Descrizione,Quantità,PrezzoUni FROM ContenutoFattura ORDER BY ID"))
+    End Sub
+
+    ' Cancella Fattura: invoice 1 of March 2025 picked, its client and rows shown, printed, then ELIMINA,
+    ' answered Yes: the invoice, its rows and its Table01 row are gone.
+    <Test>
+    Public Sub DelFatturaEliminaLaFattura()
+        CancellaFattura(False)
+    End Sub
+
+    <Test>
+    Public Sub zDelFatturaEliminaLaFattura()
+        CancellaFattura(True)
+    End Sub
+
+    Private Sub CancellaFattura(ByVal remoto As Boolean)
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Dim anteprime As New List(Of String)
+        Dim timer As Timer = ChiudiAnteprime(anteprime)
+        Try
+            If remoto Then PassaAMySql(principale)
+            Scrivi(remoto, DatiSocietari & DueClienti & Tabelle & UnaFattura)
+            messaggi.Clear()
+            Premi(principale, "ToolStripMenuItem4")
+            Dim form As Form = Modulo(If(remoto, "zDelFattura", "DelFattura"))
+            Attendi(Function() form.Visible)
+            Scegli(form, "ComboBox1", "2025")
+            Scegli(form, "ComboBox9", "3")
+            Scegli(form, "ComboBox7", "1")
+            Dim righe As DataGridView = Casella(form, "DataGridView1")
+            Assert.AreEqual("Montatura|2|100,00|244,00", String.Join("|", {3, 1, 4, 8}.Select(Function(c) righe.Rows(0).Cells(c).Value)))
+            Assert.AreEqual("Verdi|Anna", Casella(form, "TextBox19").Text & "|" & Casella(form, "TextBox21").Text)
+            Clic(form, "Button7") ' ANTEPRIMA
+            Clic(form, "Button6") ' ELIMINA
+            Assert.AreEqual({"Eliminare la Fattura N°1 dell'anno 2025 ?"}, messaggi.Take(1).ToArray())
+            Assert.AreEqual(1, anteprime.Count)
+        Finally
+            timer.Stop()
+            Esci(principale)
+        End Try
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+        For Each tabella As String In {"Fatture", "ContenutoFattura", "Table01"}
+            Assert.AreEqual("0", Leggi(remoto, "SELECT count(*) FROM " & tabella), tabella)
+        Next
+    End Sub
+
+    ' Lista Fatture: the list shows invoice 1 of March 2025 with its client, a click on it shows the invoice,
+    ' its preview is printed, and (Access only) Genera Fattura Elettronica writes its e-invoice record.
+    <Test>
+    Public Sub VisualFatturaElencaMostraStampaEGeneraLaFatturaElettronica()
+        ListaFatture(False)
+    End Sub
+
+    <Test>
+    Public Sub zVisualFatturaElencaMostraStampaEGeneraLaFatturaElettronica()
+        ListaFatture(True)
+    End Sub
+
+    Private Sub ListaFatture(ByVal remoto As Boolean)
+        Dim cartella As String = ""
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Dim anteprime As New List(Of String)
+        Dim timer As Timer = ChiudiAnteprime(anteprime, True)
+        Try
+            If remoto Then PassaAMySql(principale)
+            Scrivi(remoto, DatiSocietari & DueClienti & Tabelle & UnaFattura)
+            messaggi.Clear()
+            Premi(principale, "ToolStripMenuItem15")
+            Dim form As Form = Modulo(If(remoto, "zVisualFattura", "VisualFattura"))
+            Attendi(Function() form.Visible)
+            Dim lista As DataGridView = Casella(form, "DataGridView4")
+            Assert.AreEqual("2025|3|10|1|Verdi Anna", String.Join("|", lista.Rows(0).Cells.Cast(Of DataGridViewCell).Take(5).Select(Function(c) c.Value.ToString().Trim())))
+            lista.CurrentCell = lista.Rows(0).Cells(0)
+            Invoca(lista, "OnMouseClick", New MouseEventArgs(MouseButtons.Left, 1, 10, 30, 0))
+            Dim righe As DataGridView = Casella(form, "DataGridView1")
+            Assert.AreEqual("Montatura", righe.Rows(0).Cells(3).Value)
+            cartella = Stampante()
+            Clic(form, "Button7") ' ANTEPRIMA, then its Stampa
+            Assert.AreEqual(1, anteprime.Count)
+            If Not remoto Then
+                Clic(form, "Button2") ' Genera Fattura Elettronica (on the Access files only)
+                Assert.AreEqual({"Salvare il documento Fttura Elettronica N°:1, Anno:2025?", "La Fattura è stata Generata in formato Elettronico."}, messaggi.ToArray())
+                Assert.AreEqual("1", Sqlite("Database.mdb", "SELECT count(*) FROM DocFtPAPR12 WHERE Numero=1 AND Anno=2025"))
+            End If
+            Assert.AreEqual(0, messaggi.Count - If(remoto, 0, 2), String.Join(" / ", messaggi))
+        Finally
+            timer.Stop()
+            Esci(principale)
+        End Try
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+        Assert.AreEqual(1, Pdf(cartella, 1))
+    End Sub
+
+    ' Modifica Fattura Ricevuta: received invoice 1 of March 2025 picked, a row added, the payment changed,
+    ' the preview looked at, then MODIFICA.
+    <Test>
+    Public Sub ModFatturaRModificaRigheEPagamento()
+        ModificaFatturaRicevuta(False)
+    End Sub
+
+    <Test>
+    Public Sub zModFatturaRModificaRigheEPagamento()
+        ModificaFatturaRicevuta(True)
+    End Sub
+
+    Private Sub ModificaFatturaRicevuta(ByVal remoto As Boolean)
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Dim anteprime As New List(Of String)
+        Dim timer As Timer = ChiudiAnteprime(anteprime)
+        Try
+            If remoto Then PassaAMySql(principale)
+            Scrivi(remoto, DatiSocietari & DueFornitori & Tabelle & UnaFatturaRicevuta)
+            messaggi.Clear()
+            Premi(principale, "ToolStripMenuItem13")
+            Dim form As Form = Modulo(If(remoto, "zModFatturaR", "ModFatturaR"))
+            Attendi(Function() form.Visible)
+            Scegli(form, "ComboBox1", "2025")
+            Scegli(form, "ComboBox9", "3")
+            Scegli(form, "ComboBox7", "1")
+            Dim righe As DataGridView = Casella(form, "DataGridView1")
+            Assert.AreEqual(1, righe.RowCount)
+            Assert.AreEqual("Lenti Srl", Casella(form, "TextBox20").Text)
+            Riga(form, "1", "Astuccio", "10", "22", "0")
+            Scegli(form, "ComboBox4", "Bonifico")
+            Clic(form, "Button7") ' ANTEPRIMA
+            Clic(form, "Button6") ' MODIFICA
+            Assert.Contains("Fattura modificata", messaggi)
+            Assert.AreEqual(1, anteprime.Count)
+        Finally
+            timer.Stop()
+            Esci(principale)
+        End Try
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+        Assert.AreEqual("1|10|3|2025|Bonifico", Leggi(remoto, "SELECT Numero,Giorno,Mese,Anno,Pagamento FROM FattureR"))
+        Assert.AreEqual("Lenti|5|40" & vbLf & "Astuccio|1|10", Leggi(remoto, "SELECT Descrizione,Quantità,PrezzoUni FROM ContenutoFatturaR ORDER BY ID"))
+    End Sub
+
+    ' Cancella Fattura Ricevuta: received invoice 1 of March 2025 picked, its supplier and rows shown, then
+    ' ELIMINA, answered Yes: the invoice and its rows are gone.
+    <Test>
+    Public Sub DelFatturaREliminaLaFattura()
+        CancellaFatturaRicevuta(False)
+    End Sub
+
+    <Test>
+    Public Sub zDelFatturaREliminaLaFattura()
+        CancellaFatturaRicevuta(True)
+    End Sub
+
+    Private Sub CancellaFatturaRicevuta(ByVal remoto As Boolean)
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Try
+            If remoto Then PassaAMySql(principale)
+            Scrivi(remoto, DatiSocietari & DueFornitori & Tabelle & UnaFatturaRicevuta)
+            messaggi.Clear()
+            Premi(principale, "ToolStripMenuItem14")
+            Dim form As Form = Modulo(If(remoto, "zDelFatturaR", "DelFatturaR"))
+            Attendi(Function() form.Visible)
+            Scegli(form, "ComboBox1", "2025")
+            Scegli(form, "ComboBox9", "3")
+            Scegli(form, "ComboBox7", "1")
+            Dim righe As DataGridView = Casella(form, "DataGridView1")
+            Assert.AreEqual("Lenti|5", righe.Rows(0).Cells(3).Value & "|" & righe.Rows(0).Cells(1).Value)
+            Assert.AreEqual("Lenti Srl", Casella(form, "TextBox20").Text)
+            Clic(form, "Button6") ' ELIMINA
+            StringAssert.StartsWith("Eliminare", messaggi(0))
+        Finally
+            Esci(principale)
+        End Try
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+        For Each tabella As String In {"FattureR", "ContenutoFatturaR"}
+            Assert.AreEqual("0", Leggi(remoto, "SELECT count(*) FROM " & tabella), tabella)
+        Next
+    End Sub
+
+    ' Lista Fatture Ricevute: the list shows received invoice 1 of March 2025 with its supplier, a click on it
+    ' shows the invoice, and its preview is printed.
+    <Test>
+    Public Sub VisualFatturaRElencaMostraEStampa()
+        ListaFattureRicevute(False)
+    End Sub
+
+    <Test>
+    Public Sub zVisualFatturaRElencaMostraEStampa()
+        ListaFattureRicevute(True)
+    End Sub
+
+    Private Sub ListaFattureRicevute(ByVal remoto As Boolean)
+        Dim cartella As String = ""
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Dim anteprime As New List(Of String)
+        Dim timer As Timer = ChiudiAnteprime(anteprime, True)
+        Try
+            If remoto Then PassaAMySql(principale)
+            Scrivi(remoto, DatiSocietari & DueFornitori & Tabelle & UnaFatturaRicevuta)
+            messaggi.Clear()
+            Premi(principale, "ToolStripMenuItem16")
+            Dim form As Form = Modulo(If(remoto, "zVisualFatturaR", "VisualFatturaR"))
+            Attendi(Function() form.Visible)
+            Dim lista As DataGridView = Casella(form, "DataGridView4")
+            Assert.AreEqual("2025|3|10|77", String.Join("|", lista.Rows(0).Cells.Cast(Of DataGridViewCell).Take(4).Select(Function(c) c.Value.ToString().Trim())))
+            StringAssert.Contains("Lenti Srl", lista.Rows(0).Cells(5).Value.ToString())
+            lista.CurrentCell = lista.Rows(0).Cells(0)
+            Invoca(lista, "OnMouseClick", New MouseEventArgs(MouseButtons.Left, 1, 10, 30, 0))
+            Assert.AreEqual("Lenti", CType(Casella(form, "DataGridView1"), DataGridView).Rows(0).Cells(3).Value)
+            cartella = Stampante()
+            Clic(form, "Button7") ' ANTEPRIMA, then its Stampa
+            Assert.AreEqual(1, anteprime.Count)
+            Assert.AreEqual(0, messaggi.Count, String.Join(" / ", messaggi))
+        Finally
+            timer.Stop()
+            Esci(principale)
+        End Try
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+        Assert.AreEqual(1, Pdf(cartella, 1))
+    End Sub
+
+    ' Emetti Ricevuta Fiscale: a client picked, a row added with Ricava IVA and one tagged with the Sistema TS
+    ' expense type, the preview looked at, then EMETTI and its two copies printed.
+    <Test>
+    Public Sub InsRicevutaFiscaleEmetteEStampa()
+        EmettiRicevuta(False)
+    End Sub
+
+    <Test>
+    Public Sub zInsRicevutaFiscaleEmetteEStampa()
+        EmettiRicevuta(True)
+    End Sub
+
+    Private Sub EmettiRicevuta(ByVal remoto As Boolean)
+        Dim cartella As String = ""
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Dim anteprime As New List(Of String)
+        Dim timer As Timer = ChiudiAnteprime(anteprime)
+        Try
+            If remoto Then PassaAMySql(principale)
+            Scrivi(remoto, DatiSocietari & DueClienti & Tabelle)
+            messaggi.Clear()
+            Premi(principale, "ToolStripMenuItem18")
+            Dim form As Form = Modulo(If(remoto, "zInsRicevutaFiscale", "InsRicevutaFiscale"))
+            Attendi(Function() form.Visible)
+            CType(Casella(form, "ComboBox1"), ComboBox).SelectedIndex = 1
+            Riga(form, "1", "Montatura", "122", "22", "0", "Button4") ' Ricava IVA: 122 lordo = 100 netto
+            Riga(form, "2", "Lenti", "50", "4", "0")
+            CType(Casella(form, "ComboBox4"), ComboBox).SelectedIndex = 0
+            Clic(form, "Button7") ' ANTEPRIMA
+            cartella = Stampante()
+            Clic(form, "Button6") ' EMETTI
+            Assert.Contains("Si desidera stampare 2 copie della Rivevuta Fiscale appena emessa?", messaggi)
+            Assert.AreEqual(1, anteprime.Count)
+        Finally
+            timer.Stop()
+            Esci(principale)
+        End Try
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+        Assert.AreEqual("1|Contanti", Leggi(remoto, "SELECT Numero,Pagamento FROM RicevuteFiscali"))
+        Assert.AreEqual("Verdi|Anna", Leggi(remoto, "SELECT Cognome,Nome FROM ClienteRicevutaFiscale"))
+        Assert.AreEqual("Montatura|1|100" & vbLf & "Lenti|2|50", Leggi(remoto, "SELECT Descrizione,Quantità,PrezzoUni FROM ContenutoRicevutaFiscale ORDER BY ID"))
+        Assert.AreEqual(2, Pdf(cartella, 2))
+    End Sub
+
+    ' Modifica Ricevuta Fiscale: receipt 1 of March 2025 picked, a row added, the payment changed, the preview
+    ' looked at, then MODIFICA.
+    <Test>
+    Public Sub ModRicevutaFiscaleModificaRigheEPagamento()
+        ModificaRicevuta(False)
+    End Sub
+
+    <Test>
+    Public Sub zModRicevutaFiscaleModificaRigheEPagamento()
+        ModificaRicevuta(True)
+    End Sub
+
+    Private Sub ModificaRicevuta(ByVal remoto As Boolean)
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Dim anteprime As New List(Of String)
+        Dim timer As Timer = ChiudiAnteprime(anteprime)
+        Try
+            If remoto Then PassaAMySql(principale)
+            Scrivi(remoto, DatiSocietari & DueClienti & Tabelle & UnaRicevuta)
+            messaggi.Clear()
+            Premi(principale, "ToolStripMenuItem19")
+            Dim form As Form = Modulo(If(remoto, "zModRicevutaFiscale", "ModRicevutaFiscale"))
+            Attendi(Function() form.Visible)
+            Scegli(form, "ComboBox1", "2025")
+            Scegli(form, "ComboBox9", "3")
+            Scegli(form, "ComboBox7", "1")
+            Assert.AreEqual(1, CType(Casella(form, "DataGridView1"), DataGridView).RowCount)
+            Assert.AreEqual("Verdi", Casella(form, "TextBox19").Text)
+            Riga(form, "1", "Astuccio", "10", "22", "0")
+            Scegli(form, "ComboBox4", "Bonifico")
+            Clic(form, "Button7") ' ANTEPRIMA
+            Clic(form, "Button6") ' MODIFICA
+            Assert.AreEqual(1, anteprime.Count)
+        Finally
+            timer.Stop()
+            Esci(principale)
+        End Try
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+        Assert.AreEqual("1|10|3|2025|Bonifico", Leggi(remoto, "SELECT Numero,Giorno,Mese,Anno,Pagamento FROM RicevuteFiscali"))
+        Assert.AreEqual("Montatura|2|100" & vbLf & "Astuccio|1|10", Leggi(remoto, "SELECT Descrizione,Quantità,PrezzoUni FROM ContenutoRicevutaFiscale ORDER BY ID"))
+    End Sub
+
+    ' Cancella Ricevuta Fiscale: receipt 1 of March 2025 picked, its client and rows shown, then ELIMINA,
+    ' answered Yes: the receipt and its rows are gone.
+    <Test>
+    Public Sub DelRicevutaFiscaleEliminaLaRicevuta()
+        CancellaRicevuta(False)
+    End Sub
+
+    <Test>
+    Public Sub zDelRicevutaFiscaleEliminaLaRicevuta()
+        CancellaRicevuta(True)
+    End Sub
+
+    Private Sub CancellaRicevuta(ByVal remoto As Boolean)
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Try
+            If remoto Then PassaAMySql(principale)
+            Scrivi(remoto, DatiSocietari & DueClienti & Tabelle & UnaRicevuta)
+            messaggi.Clear()
+            Premi(principale, "ToolStripMenuItem20")
+            Dim form As Form = Modulo(If(remoto, "zDelRicevutaFiscale", "DelRicevutaFiscale"))
+            Attendi(Function() form.Visible)
+            Scegli(form, "ComboBox1", "2025")
+            Scegli(form, "ComboBox9", "3")
+            Scegli(form, "ComboBox7", "1")
+            Dim righe As DataGridView = Casella(form, "DataGridView1")
+            Assert.AreEqual("Montatura|2", righe.Rows(0).Cells(3).Value & "|" & righe.Rows(0).Cells(1).Value)
+            Assert.AreEqual("Verdi", Casella(form, "TextBox19").Text)
+            Clic(form, "Button6") ' ELIMINA
+            StringAssert.StartsWith("Eliminare", messaggi(0))
+        Finally
+            Esci(principale)
+        End Try
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+        For Each tabella As String In {"RicevuteFiscali", "ContenutoRicevutaFiscale"}
+            Assert.AreEqual("0", Leggi(remoto, "SELECT count(*) FROM " & tabella), tabella)
+        Next
+    End Sub
+
+    ' Lista Ricevute Fiscali: the list shows receipt 1 of March 2025 with its client's surname and name, a
+    ' click on it shows the receipt, and its preview is printed.
+    <Test>
+    Public Sub VisualRicevutaFiscaleElencaMostraEStampa()
+        ListaRicevute(False)
+    End Sub
+
+    <Test>
+    Public Sub zVisualRicevutaFiscaleElencaMostraEStampa()
+        ListaRicevute(True)
+    End Sub
+
+    Private Sub ListaRicevute(ByVal remoto As Boolean)
+        Dim cartella As String = ""
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Dim anteprime As New List(Of String)
+        Dim timer As Timer = ChiudiAnteprime(anteprime, True)
+        Try
+            If remoto Then PassaAMySql(principale)
+            Scrivi(remoto, DatiSocietari & DueClienti & Tabelle & UnaRicevuta)
+            messaggi.Clear()
+            Premi(principale, "ToolStripMenuItem21")
+            Dim form As Form = Modulo(If(remoto, "zVisualRicevutaFiscale", "VisualRicevutaFiscale"))
+            Attendi(Function() form.Visible)
+            Dim lista As DataGridView = Casella(form, "DataGridView4")
+            Dim riga As String = String.Join("|", lista.Rows(0).Cells.Cast(Of DataGridViewCell).Select(Function(c) c.Value & ""))
+            StringAssert.StartsWith("2025|3|10|1|", riga)
+            StringAssert.Contains("Verdi Anna", riga)
+            lista.CurrentCell = lista.Rows(0).Cells(0)
+            Invoca(lista, "OnMouseClick", New MouseEventArgs(MouseButtons.Left, 1, 10, 30, 0))
+            Assert.AreEqual("Montatura", CType(Casella(form, "DataGridView1"), DataGridView).Rows(0).Cells(3).Value)
+            cartella = Stampante()
+            Clic(form, "Button7") ' ANTEPRIMA, then its Stampa
+            Assert.AreEqual(1, anteprime.Count)
+            Assert.AreEqual(0, messaggi.Count, String.Join(" / ", messaggi))
+        Finally
+            timer.Stop()
+            Esci(principale)
+        End Try
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+        Assert.AreEqual(1, Pdf(cartella, 1))
+    End Sub
+
+    ' Contabilità > Numerazioni/Date: invoice 1 of 10 March 2025 found among the invoices of 2025, its day and
+    ' month changed to 12 April, then Modifica, answered Yes.
+    <Test>
+    Public Sub NumerazioniDateCambiaLaDataDiUnaFattura()
+        NumerazioniDate(False)
+    End Sub
+
+    <Test>
+    Public Sub zNumerazioniDateCambiaLaDataDiUnaFattura()
+        NumerazioniDate(True)
+    End Sub
+
+    Private Sub NumerazioniDate(ByVal remoto As Boolean)
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Try
+            If remoto Then PassaAMySql(principale)
+            Scrivi(remoto, DatiSocietari & DueClienti & Tabelle & UnaFattura)
+            messaggi.Clear()
+            Premi(principale, "NumerazioniDateToolStripMenuItem")
+            Dim form As Form = Modulo(If(remoto, "zNumerazioniDateContabilità", "NumerazioniDateContabilità"))
+            Attendi(Function() form.Visible)
+            CType(Casella(form, "RadioButton1"), RadioButton).Checked = True ' Fatture
+            CType(Casella(form, "CheckBox1"), CheckBox).Checked = True
+            CType(Casella(form, "NumericUpDown1"), NumericUpDown).Value = 2025
+            Clic(form, "Button2") ' RICERCA
+            Dim lista As DataGridView = Casella(form, "DataGridView4")
+            Assert.AreEqual(1, lista.RowCount)
+            lista.CurrentCell = lista.Rows(0).Cells(1)
+            Invoca(lista, "OnCellClick", New DataGridViewCellEventArgs(1, 0))
+            Assert.AreEqual("2025|3|10|1", String.Join("|", {"TextBox1", "TextBox2", "TextBox3", "TextBox4"}.Select(Function(n) Casella(form, n).Text)))
+            StringAssert.Contains("Verdi", Casella(form, "TextBox6").Text)
+            Casella(form, "TextBox2").Text = "4"
+            Casella(form, "TextBox3").Text = "12"
+            Clic(form, "Button1") ' Modifica
+            Assert.AreEqual(1, messaggi.Count, String.Join(" / ", messaggi))
+            StringAssert.StartsWith("Modificare Fatture N°1", messaggi(0))
+        Finally
+            Esci(principale)
+        End Try
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+        Assert.AreEqual("1|12|4|2025", Leggi(remoto, "SELECT Numero,Giorno,Mese,Anno FROM Fatture"))
+    End Sub
+
+    ' The shop's header (the company data) that the invoice forms ask for before they open.
+    Private Const DatiSocietari As String = "INSERT INTO DatiFatture (ID,Nome,Via,N,CAP,Citta,Stato,Piva,CF,Reg,Logo) VALUES (0,'Ottica Prova','Via Dante','3','20100','Milano','Italia','01234567890','01234567890','','');"
+
+    Private Const DueClienti As String = "INSERT INTO Anagrafica (RagioneSociale,Cognome,Nome,CodiceFiscale) VALUES ('','Rossi','Mario','RSSMRA'),('','Verdi','Anna','VRDNNA');"
+    Private Const Tabelle As String = "INSERT INTO Pagamento (Nome) VALUES ('Contanti'),('Bonifico');INSERT INTO Misura (Nome) VALUES ('pz');"
+
+    ' Invoice 1 of 10 March 2025 to the second client, one row, as Emetti Fattura writes it.
+    Private Const UnaFattura As String = "INSERT INTO Fatture (Numero,Giorno,Mese,Anno,Pagamento,ST,SIN,SIM,ARTIVA,Numerazione,IPC,MarchioCE) VALUES (1,10,3,2025,'Contanti','0,00','0,00','0,00','',' ',0,'SI');" &
+        "INSERT INTO IntestazioneFattura (Fattura,Nome,Via,N,CAP,Citta,Stato,Piva,CF,Reg,Logo) VALUES (1,'Ottica Prova','Via Dante','3','20100','Milano','Italia','01234567890','01234567890','','');" &
+        "INSERT INTO IvaFatture (IDFattura,IVA1,IVA2,IVA3,IVA4) VALUES (1,0,4,10,22);" &
+        "INSERT INTO ClienteFattura (Fattura,RagSociale,Cognome,Nome,Via,N,CAP,Città,Piva,CF,Stato,Provincia,Intestazione) VALUES (1,'','Verdi','Anna','','','','','','VRDNNA','','','CN');" &
+        "INSERT INTO ContenutoFattura (Fattura,Descrizione,Un,Quantità,PrezzoUni,AliquotaIVA,Sconto,CODICE,Prez3) VALUES (1,'Montatura','pz',2,100,0.22,0,'',100);" &
+        "INSERT INTO Table01 (CampoA1,CampoA2) VALUES ('1','');"
+
+    Private Const DueFornitori As String = "INSERT INTO Fornitori (RagioneSociale,Cognome,Nome,Piva) VALUES ('Lenti Srl','','','01111111111'),('Montature Spa','','','02222222222');"
+
+    ' Received invoice 1 of 10 March 2025 from the first supplier, one row, as its forms write it.
+    Private Const UnaFatturaRicevuta As String = "INSERT INTO FattureR (Numero,Giorno,Mese,Anno,Pagamento,ST,SIN,SIM,ARTIVA,Numerazione,NumeroR,NumeroRBis) VALUES (1,10,3,2025,'Contanti','0,00','0,00','0,00','','',1,'77');" &
+        "INSERT INTO IntestazioneFatturaR (Fattura,Nome,Via,N,CAP,Citta,Stato,Piva,CF,Reg,Logo) VALUES (1,'Ottica Prova','Via Dante','3','20100','Milano','Italia','01234567890','01234567890','','');" &
+        "INSERT INTO IvaFattureR (IDFattura,IVA1,IVA2,IVA3,IVA4) VALUES (1,0,4,10,22);" &
+        "INSERT INTO ClienteFatturaR (Fattura,RagSociale,Cognome,Nome,Via,N,CAP,Città,Piva,CF,Stato,Provincia,Intestazione) VALUES (1,'Lenti Srl','','','','','','','01111111111','','','','R');" &
+        "INSERT INTO ContenutoFatturaR (Fattura,Descrizione,Un,Quantità,PrezzoUni,AliquotaIVA,Sconto,CODICE,Prez3) VALUES (1,'Lenti','pz',5,40,0.22,0,'',40);"
+
+    ' Receipt 1 of 10 March 2025 to the second client, one row, as Emetti Ricevuta Fiscale writes it.
+    Private Const UnaRicevuta As String = "INSERT INTO RicevuteFiscali (Numero,Giorno,Mese,Anno,Pagamento,ST,SIN,SIM,ARTIVA) VALUES (1,10,3,2025,'Contanti','0,00','0,00','0,00','');" &
+        "INSERT INTO IntestazioneRicevutaFiscale (Fattura,Nome,Via,N,CAP,Citta,Stato,Piva,CF,Reg,Logo) VALUES (1,'Ottica Prova','Via Dante','3','20100','Milano','Italia','01234567890','01234567890','','');" &
+        "INSERT INTO IvaRicFisc (IDFattura,IVA1,IVA2,IVA3,IVA4) VALUES (1,0,4,10,22);" &
+        "INSERT INTO ClienteRicevutaFiscale (Fattura,RagSociale,Cognome,Nome,Via,N,CAP,Città,Piva,CF,Stato,Provincia,Intestazione) VALUES (1,'','Verdi','Anna','','','','','','VRDNNA','','','CN');" &
+        "INSERT INTO ContenutoRicevutaFiscale (Fattura,Descrizione,Un,Quantità,PrezzoUni,AliquotaIVA,Sconto,CODICE,Prez3) VALUES (1,'Montatura','pz',2,100,0.22,0,'',100);" &
+        "INSERT INTO Table01 (CampoA7,CampoA8) VALUES ('1','');"
+
+    ' An item of a list of the form picked by its text.
+    Private Shared Sub Scegli(ByVal form As Form, ByVal lista As String, ByVal voce As String)
+        Dim combo As ComboBox = Casella(form, lista)
+        combo.SelectedIndex = combo.Items.Cast(Of Object).ToList().FindIndex(Function(o) o.ToString() = voce)
+        Assert.GreaterOrEqual(combo.SelectedIndex, 0, lista & ": " & voce)
+    End Sub
+
+    ' A button of the form pressed, as its user presses it.
+    Private Shared Sub Clic(ByVal form As Form, ByVal pulsante As String)
+        CType(Casella(form, pulsante), Button).PerformClick()
+    End Sub
+
+    ' A protected member of a control (OnCellClick ...) called as the screen calls it.
+    Private Shared Sub Invoca(ByVal controllo As Object, ByVal metodo As String, ByVal argomento As Object)
+        controllo.GetType().GetMethod(metodo, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(controllo, New Object() {argomento})
+    End Sub
+
+    ' A document row typed in the row fields (the first unit, quantity, description, price, VAT rate, discount), the
+    ' helper button pressed when one is given (Ricava IVA, Calcola %), then Inserisci riga.
+    Private Shared Sub Riga(ByVal form As Form, ByVal quantita As String, ByVal descrizione As String, ByVal prezzo As String, ByVal iva As String, ByVal sconto As String, Optional ByVal aiuto As String = "")
+        CType(Casella(form, "ComboBox2"), ComboBox).SelectedIndex = 0
+        Casella(form, "TextBox10").Text = quantita
+        Casella(form, "TextBox11").Text = descrizione
+        Casella(form, "TextBox12").Text = prezzo
+        Scegli(form, "ComboBox3", iva)
+        Casella(form, "TextBox14").Text = sconto
+        If aiuto <> "" Then Clic(form, aiuto)
+        Clic(form, "Button5")
+    End Sub
+
+    ' The printer stand-in set up to write its PDFs in a fresh folder, which is returned.
+    Private Shared Function Stampante() As String
+        Dim cartella As String = Path.Combine(Application.StartupPath, "Stampe")
+        If Directory.Exists(cartella) Then Directory.Delete(cartella, True)
+        EseguiStub("print", "setup", """" & cartella & """")
+        Return cartella
+    End Function
+
+    ' The number of PDFs in the folder, once quanti have come (or after a minute).
+    Private Shared Function Pdf(ByVal cartella As String, ByVal quanti As Integer) As Integer
+        Dim file As String() = {}
+        For i As Integer = 1 To 300
+            file = Directory.GetFiles(cartella, "*.pdf", SearchOption.AllDirectories)
+            If file.Length >= quanti Then Exit For
+            Threading.Thread.Sleep(200)
+        Next
+        Threading.Thread.Sleep(500)
+        Return file.Count(Function(f) Text.Encoding.ASCII.GetString(IO.File.ReadAllBytes(f), 0, 4) = "%PDF")
+    End Function
+
+    ' A timer that closes each print preview the program shows (its Chiudi button), recording it;
+    ' stampa, it presses the preview's Stampa first.
+    Private Shared Function ChiudiAnteprime(ByVal anteprime As List(Of String), Optional ByVal stampa As Boolean = False) As Timer
+        Dim timer As New Timer With {.Interval = 100}
+        AddHandler timer.Tick, Sub()
+                                   For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                                       If f.GetType().Name = "PrintPreviewDialog" AndAlso f.Visible Then
+                                           anteprime.Add(f.Text)
+                                           If stampa Then f.Controls.OfType(Of ToolStrip)().Single().Items("Stampa").PerformClick()
+                                           f.Controls.OfType(Of ToolStrip)().Single().Items("Chiudi").PerformClick()
+                                       End If
+                                   Next
+                               End Sub
+        timer.Start()
+        Return timer
+    End Function
+
+    ' A timer that answers the input box the program shows (a plain form with a box and OK) with valore.
+    Private Shared Function RispondiInputBox(ByVal valore As String) As Timer
+        Dim timer As New Timer With {.Interval = 100}
+        AddHandler timer.Tick, Sub()
+                                   For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                                       If f.GetType() Is GetType(Form) AndAlso f.Visible AndAlso f.Controls.OfType(Of TextBox).Any() Then
+                                           f.Controls.OfType(Of TextBox).First().Text = valore
+                                           f.Controls.OfType(Of Button).First(Function(b) b.Text = "OK").PerformClick()
+                                       End If
+                                   Next
+                               End Sub
+        timer.Start()
+        Return timer
+    End Function
+
+    ' Statements run on the Access file (sqlite3) or, remoto, on MariaDB.
+    Private Shared Sub Scrivi(ByVal remoto As Boolean, ByVal sql As String)
+        If remoto Then Mysql(sql) Else Sqlite("Database.mdb", sql)
+    End Sub
+
+    ' A query's rows as sqlite3 prints them (columns joined by |, rows by a line feed), on the Access
+    ' file or, remoto, on MariaDB.
+    Private Shared Function Leggi(ByVal remoto As Boolean, ByVal sql As String) As String
+        If Not remoto Then Return Sqlite("Database.mdb", sql)
+        Dim righe As New List(Of String)
+        Using cn As New MySqlConnection(Server)
+            cn.Open()
+            Using dr As MySqlDataReader = New MySqlCommand(sql, cn).ExecuteReader()
+                While dr.Read()
+                    righe.Add(String.Join("|", Enumerable.Range(0, dr.FieldCount).Select(Function(i) Convert.ToString(dr(i), Globalization.CultureInfo.InvariantCulture))))
+                End While
+            End Using
+        End Using
+        Return String.Join(vbLf, righe)
+    End Function
+
+    ' A statement run on the remote database (contabilita); the first column of its first row.
+    Private Shared Function Mysql(ByVal sql As String) As Object
+        Using cn As New MySqlConnection(Server)
+            cn.Open()
+            Return New MySqlCommand(sql, cn).ExecuteScalar()
+        End Using
+    End Function
+
+End Class

@@ -1,0 +1,361 @@
+Imports System.IO
+Imports NUnit.Framework
+
+' The e-invoices (Contabilità > Fatture > Fatture Elettroniche): the v1.1 composer on the Access
+' files, its twin on MariaDB, the quick v1.2 invoice, the PA and private v1.2 e-invoices and the
+' sending platform. Each starts from an invoice issued as InsFattura issues it (two rows), put in
+' with sqlite3 as InsFattura's emit writes it (Fatture, IntestazioneFattura, ClienteFattura,
+' ContenutoFattura), for a customer of the Anagrafica, with the shop's own data in DatiFatture.
+' The "Fatturazione Plus" module check (Principale.TextBox7 = "SI") stays in force: where a
+' function stands behind it, the test sets the flag as the bought module does and begins there.
+<TestFixture>
+Public Class FatturePA
+
+    <Test>
+    Public Sub FatturePAComponeSalvaEGeneraXMLDaUnaFatturaEmessa()
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        FatturaEmessa()
+        Dim xml As String = Path.Combine(Application.StartupPath, "IT01234567890_00001.xml")
+        File.Delete(xml)
+        Dim visti As String() = Nothing
+        Dim dialoghi As Timer = RispondiDialoghi(Nothing)
+        Try
+            Casella(principale, "TextBox7").Text = "SI"
+            Premi(principale, "VecchieFtPAV11ToolStripMenuItem")
+            Dim fpa As Form = Modulo("FatturePA")
+            Attendi(Function() fpa.Visible)
+            Componi(fpa)
+            Clicca(fpa, "Button51") ' SALVA DOCUMENTO
+            Clicca(fpa, "Button52") ' GENERA FILE <XML>, in the folder the dialog proposes
+            visti = messaggi.ToArray()
+        Finally
+            dialoghi.Stop()
+            Esci(principale)
+        End Try
+
+        Assert.AreEqual({"Dati Inseriti.", "Dati Inseriti.", "Dati Inseriti.", "Salvare il documento N°:1, Anno:" & Date.Today.Year & "?", "File IT01234567890_00001.xml Generato."}, visti)
+        ' The document, its e-invoice (the composer issues it as invoice 2 of the year) and its file.
+        Assert.AreEqual("1|" & Date.Today.Year, Sqlite("Database.mdb", "SELECT Numero,Anno FROM DocFtPA"))
+        Assert.AreEqual("2|IT_01234567890_00001.xml|SI", Sqlite("Database.mdb", "SELECT Numero,NomeFile,Generata FROM FattureElettroniche"))
+        Assert.AreEqual("Comune di Roma|02438750586", Sqlite("Database.mdb", "SELECT RagSociale,Piva FROM ClienteFattura WHERE Fattura=(SELECT ID FROM Fatture WHERE Numero=2)"))
+        Dim documento As New Xml.XmlDocument()
+        documento.Load(xml)
+        Dim testo As String = documento.OuterXml
+        For Each atteso As String In {"<CodiceDestinatario>UFABCD</CodiceDestinatario>", "<Denominazione>Ottica Aurora Srl</Denominazione>", "<Denominazione>Comune di Roma</Denominazione>",
+                                      "<Descrizione>Montatura Aurora</Descrizione>", "<Descrizione>Lenti progressive</Descrizione>", "<PrezzoTotale>300.00</PrezzoTotale>",
+                                      "<ImponibileImporto>400.00</ImponibileImporto><Imposta>88.00</Imposta>"}
+            StringAssert.Contains(atteso, testo)
+        Next
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+    End Sub
+
+    ' The certified mail (PEC): the saved e-invoice, found in the list and marked signed with its
+    ' file, goes to the exchange system's address through the SMTP server of the PEC settings
+    ' (the stand-in on 127.0.0.1:2526); the mail carries the file and the e-invoice is marked sent.
+    <Test>
+    Public Sub FatturePAInviaTramitePECLaFatturaFirmata()
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        FatturaEmessa()
+        ' The file as the signing program leaves it, in a folder of its own.
+        Dim firmato As String = Path.Combine(Application.StartupPath, "Firmate", "IT01234567890_00001.xml.p7m")
+        Directory.CreateDirectory(Path.GetDirectoryName(firmato))
+        File.WriteAllText(firmato, "<FatturaElettronica/>")
+        Dim cartella As String = Path.Combine(Application.StartupPath, "PostaPEC")
+        If Directory.Exists(cartella) Then Directory.Delete(cartella, True)
+        Dim smtp As Process = Process.Start(New ProcessStartInfo("mono", """" & Path.Combine(Application.StartupPath, "Smtp.exe") & """ 2526 """ & cartella & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        smtp.StandardOutput.ReadLine() ' listening
+        Dim dialoghi As Timer = RispondiDialoghi(Function() firmato)
+        Try
+            Casella(principale, "TextBox7").Text = "SI"
+            Premi(principale, "VecchieFtPAV11ToolStripMenuItem")
+            Dim fpa As Form = Modulo("FatturePA")
+            Attendi(Function() fpa.Visible)
+            Componi(fpa)
+            Clicca(fpa, "Button51") ' SALVA DOCUMENTO
+            ' The list of the e-invoices: CERCA, the row picked, SET FIRMATA with the signed file.
+            Clicca(fpa, "Button59")
+            Seleziona(fpa, "DataGridView23", 0)
+            Clicca(fpa, "Button62")
+            Seleziona(fpa, "DataGridView23", 0)
+            ' The PEC account and server, saved, then the send.
+            Casella(fpa, "TextBox342").Text = "ottica.aurora@pec.example"
+            Casella(fpa, "TextBox343").Text = "segreta"
+            Clicca(fpa, "Button69")
+            Casella(fpa, "TextBox347").Text = "127.0.0.1"
+            Casella(fpa, "TextBox348").Text = "2526"
+            Clicca(fpa, "Button73")
+            messaggi.Clear()
+            Clicca(fpa, "Button53")
+            Assert.AreEqual({"Spedire la Fattura ID:1 N°2 Data:" & Date.Today.ToString("d/M/yyyy") & " All'indirizzo di PEC sdi01@pec.fatturapa.it ?", "PEC Inviata Correttamente."}, messaggi.ToArray())
+        Finally
+            dialoghi.Stop()
+            smtp.Kill()
+            Esci(principale)
+        End Try
+
+        Assert.AreEqual("SI|SI|IT01234567890_00001.xml.p7m", Sqlite("Database.mdb", "SELECT Firmata,Spedita,FileFirmato FROM FattureElettroniche"))
+        Assert.AreEqual("ottica.aurora@pec.example|segreta|sdi01@pec.fatturapa.it", Sqlite("Database.mdb", "SELECT Stato1,Stato2,Stato3 FROM TORVALIOOpzioni WHERE Descrizione='CredenzialiPEC'"))
+        Dim posta As String() = Directory.GetFiles(cartella, "*.eml")
+        Assert.AreEqual(1, posta.Length)
+        Dim testo As String = File.ReadAllText(posta(0))
+        StringAssert.Contains("From: <ottica.aurora@pec.example>", testo)
+        StringAssert.Contains("To: <sdi01@pec.fatturapa.it>", testo)
+        StringAssert.Contains("Subject: Fatturazione Elettronica XML", testo)
+        StringAssert.Contains("attachment; filename=""IT01234567890_00001.xml.p7m""", testo)
+        StringAssert.Contains(Convert.ToBase64String(Text.Encoding.ASCII.GetBytes("<FatturaElettronica/>")), testo)
+    End Sub
+
+    ' A conservation package (PdA): made in its tab, the signed e-invoice put into it from the
+    ' list (with the copy in the package's folder), then zipped.
+    <Test>
+    Public Sub FatturePACreaUnPdAConLaFatturaFirmataELoZippa()
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        FatturaEmessa()
+        Dim firmato As String = Path.Combine(Application.StartupPath, "Firmate", "IT01234567890_00001.xml.p7m")
+        Directory.CreateDirectory(Path.GetDirectoryName(firmato))
+        File.WriteAllText(firmato, "<FatturaElettronica/>")
+        Dim archivio As String = Path.Combine(Application.StartupPath, "ArchivioFtPA")
+        If Directory.Exists(archivio) Then Directory.Delete(archivio, True)
+        Dim dialoghi As Timer = RispondiDialoghi(Function() firmato)
+        Dim fpa As Form
+        Try
+            Casella(principale, "TextBox7").Text = "SI"
+            Premi(principale, "VecchieFtPAV11ToolStripMenuItem")
+            fpa = Modulo("FatturePA")
+            Attendi(Function() fpa.Visible)
+            Componi(fpa)
+            Clicca(fpa, "Button51") ' SALVA DOCUMENTO
+            Clicca(fpa, "Button59") ' CERCA
+            Seleziona(fpa, "DataGridView23", 0)
+            Clicca(fpa, "Button62") ' SET FIRMATA, with the signed file
+            Seleziona(fpa, "DataGridView23", 0)
+            Clicca(fpa, "Button88") ' to the packages
+            Casella(fpa, "TextBox364").Text = "PdA2026"
+            Casella(fpa, "TextBox361").Text = "Fatture PA " & Date.Today.Year
+            Clicca(fpa, "Button92") ' new PdA
+            Seleziona(fpa, "DataGridView24", 0)
+            Clicca(fpa, "Button86") ' the file into the PdA
+            messaggi.Clear()
+            Clicca(fpa, "Button91") ' zip
+            Assert.AreEqual(0, messaggi.Count, String.Join(" / ", messaggi))
+            Assert.IsTrue(CType(Casella(fpa, "CheckBox65"), CheckBox).Checked, "Zippato")
+        Finally
+            dialoghi.Stop()
+            Esci(principale)
+        End Try
+
+        Assert.AreEqual("PdA2026|PdA2026.zip", Sqlite("Database.mdb", "SELECT IDPdA,Zippato FROM PdA"))
+        Assert.AreEqual("PdA2026|IT01234567890_00001.xml.p7m", Sqlite("Database.mdb", "SELECT IDPdA,FileNome FROM FileGruppo"))
+        Using zip As IO.Compression.ZipArchive = IO.Compression.ZipFile.OpenRead(Path.Combine(archivio, "PdA", "PdA2026ZIP", "PdA2026.zip"))
+            Assert.AreEqual({"IT01234567890_00001.xml.p7m"}, zip.Entries.Select(Function(v) v.FullName).ToArray())
+            Using lettore As New StreamReader(zip.Entries(0).Open())
+                Assert.AreEqual("<FatturaElettronica/>", lettore.ReadToEnd())
+            End Using
+        End Using
+    End Sub
+
+    ' Home archiving: SET ARCHIVIATA on the signed e-invoice, archived at home and burnt now,
+    ' opens ArchiviazioneDomesticaFtPA, which copies the signed files into the archive's folder
+    ' on the support and records the archive's name for the e-invoice.
+    <Test>
+    Public Sub FatturePAArchiviaInCasaLaFatturaFirmata()
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        FatturaEmessa()
+        Dim firmato As String = Path.Combine(Application.StartupPath, "Firmate", "IT01234567890_00001.xml.p7m")
+        Directory.CreateDirectory(Path.GetDirectoryName(firmato))
+        File.WriteAllText(firmato, "<FatturaElettronica/>")
+        Dim supporto As String = Path.Combine(Application.StartupPath, "CDROM")
+        If Directory.Exists(supporto) Then Directory.Delete(supporto, True)
+        Directory.CreateDirectory(supporto)
+        Dim dialoghi As Timer = RispondiDialoghi(Function() firmato)
+        Try
+            Casella(principale, "TextBox7").Text = "SI"
+            Premi(principale, "VecchieFtPAV11ToolStripMenuItem")
+            Dim fpa As Form = Modulo("FatturePA")
+            Attendi(Function() fpa.Visible)
+            Componi(fpa)
+            Clicca(fpa, "Button51") ' SALVA DOCUMENTO
+            Clicca(fpa, "Button59") ' CERCA
+            Seleziona(fpa, "DataGridView23", 0)
+            Clicca(fpa, "Button62") ' SET FIRMATA, with the signed file
+            Seleziona(fpa, "DataGridView23", 0)
+            Clicca(fpa, "Button66") ' SET ARCHIVIATA: at home, burnt now
+            Dim archivio As Form = Modulo("ArchiviazioneDomesticaFtPA")
+            Attendi(Function() archivio.Visible)
+            Casella(archivio, "TextBox1").Text = "CD2026"
+            Casella(archivio, "TextBox2").Text = supporto
+            messaggi.Clear()
+            Clicca(archivio, "Button2")
+            Assert.AreEqual({"Archivio CD2026 creato."}, messaggi.ToArray())
+        Finally
+            dialoghi.Stop()
+            Esci(principale)
+        End Try
+
+        Assert.AreEqual("SI|CD2026", Sqlite("Database.mdb", "SELECT Archiviata,RifArchivio FROM FattureElettroniche"))
+        Assert.AreEqual("<FatturaElettronica/>", File.ReadAllText(Path.Combine(supporto, "CD2026", "IT01234567890_00001.xml.p7m")))
+    End Sub
+
+    ' The same e-invoice on MariaDB: after the switch through ServerRemoto, the menu item opens
+    ' zFatturePA, which saves the document and its e-invoice in the remote database and writes the
+    ' XML with the invoice's data.
+    <Test>
+    Public Sub ZFatturePAComponeSalvaEGeneraXMLSuMariaDB()
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Dim xml As String = Path.Combine(Application.StartupPath, "IT01234567890_00001.xml")
+        File.Delete(xml)
+        Dim visti As String() = Nothing
+        Dim dialoghi As Timer = RispondiDialoghi(Nothing)
+        Try
+            PassaAMySql(principale)
+            FatturaEmessaSuMariaDB()
+            Casella(principale, "TextBox7").Text = "SI"
+            messaggi.Clear()
+            Premi(principale, "VecchieFtPAV11ToolStripMenuItem")
+            Dim fpa As Form = Modulo("zFatturePA")
+            Attendi(Function() fpa.Visible)
+            Componi(fpa)
+            Clicca(fpa, "Button51") ' SALVA DOCUMENTO
+            Clicca(fpa, "Button52") ' GENERA FILE <XML>
+            visti = messaggi.ToArray()
+        Finally
+            dialoghi.Stop()
+            Esci(principale)
+        End Try
+
+        Assert.AreEqual({"Dati Inseriti.", "Dati Inseriti.", "Dati Inseriti.", "Salvare il documento N°:1, Anno:" & Date.Today.Year & "?", "File IT01234567890_00001.xml Generato."}, visti)
+        ' The document and its e-invoice are on MariaDB, none in the Access file.
+        Assert.AreEqual("1|" & Date.Today.Year, SuMariaDB("SELECT Numero,Anno FROM DocFtPA"))
+        Assert.AreEqual("2|IT_01234567890_00001.xml|SI", SuMariaDB("SELECT Numero,NomeFile,Generata FROM FattureElettroniche"))
+        Assert.AreEqual("0", Sqlite("Database.mdb", "SELECT count(*) FROM FattureElettroniche"))
+        Dim documento As New Xml.XmlDocument()
+        documento.Load(xml)
+        For Each atteso As String In {"<IdPaese>IT</IdPaese><IdCodice>01234567890</IdCodice></IdTrasmittente>", "<Denominazione>Comune di Roma</Denominazione>", "<Descrizione>Montatura Aurora</Descrizione>", "<Descrizione>Lenti progressive</Descrizione>", "<ImponibileImporto>400.00</ImponibileImporto>"}
+            StringAssert.Contains(atteso, documento.OuterXml)
+        Next
+    End Sub
+
+    ' The issued invoice composed as an e-invoice, as a user copies it into FatturePA: document 1
+    ' of this year with one invoice, the transmission and seller data, the customer picked from
+    ' the Anagrafica, the general data and the two rows with their VAT summary.
+    Private Sub Componi(ByVal fpa As Form)
+        ' Document 1 of this year, one invoice (Singola Fattura).
+        Casella(fpa, "TextBox57").Text = "1"
+        Casella(fpa, "TextBox147").Text = Date.Today.Year.ToString()
+        ' Transmission: the shop's VAT number, the sending number and the office's code; the
+        ' seller (the shop's data, loaded at the start) gets its tax regime and country.
+        Casella(fpa, "ComboBox1").Text = "IT"
+        Casella(fpa, "TextBox3").Text = "01234567890"
+        Casella(fpa, "TextBox4").Text = "00001"
+        Casella(fpa, "TextBox6").Text = "UFABCD"
+        CType(Casella(fpa, "ComboBox61"), ComboBox).SelectedIndex = 0
+        Casella(fpa, "ComboBox3").Text = "IT"
+        ' The customer of the issued invoice, picked from the Anagrafica.
+        CType(Casella(fpa, "ComboBox68"), ComboBox).SelectedIndex = 0
+        Casella(fpa, "ComboBox7").Text = "IT"
+        Casella(fpa, "ComboBox8").Text = "IT"
+        ' General data: an invoice in euro of the issued invoice's date.
+        Casella(fpa, "ComboBox11").Text = "TD01"
+        Casella(fpa, "ComboBox12").Text = "EUR"
+        Casella(fpa, "TextBox74").Text = Date.Today.ToString("yyyy-MM-dd")
+        Clicca(fpa, "Button15")
+        ' The two rows of the issued invoice, each with its VAT summary.
+        For Each riga As String() In {New String() {"Montatura Aurora", "1.00", "100.00", "100.00"}, New String() {"Lenti progressive", "2.00", "150.00", "300.00"}}
+            Casella(fpa, "TextBox156").Text = riga(0)
+            Casella(fpa, "TextBox157").Text = riga(1)
+            Casella(fpa, "TextBox158").Text = "PZ"
+            Casella(fpa, "TextBox162").Text = riga(2)
+            Casella(fpa, "TextBox165").Text = riga(3)
+            Casella(fpa, "TextBox166").Text = "22.00"
+            Casella(fpa, "TextBox179").Text = "22.00"
+            Casella(fpa, "TextBox181").Text = riga(3)
+            Casella(fpa, "ComboBox29").Text = "I"
+            Clicca(fpa, "Button12")
+        Next
+    End Sub
+
+    ' The shop's data, a customer, and invoice 1 issued to it with two rows, as InsFattura writes them.
+    Private Sub FatturaEmessa()
+        Dim oggi As Date = Date.Today
+        Sqlite("Database.mdb", "INSERT INTO DatiFatture (ID,Nome,Via,N,CAP,Citta,Stato,Piva,CF) VALUES (0,'Ottica Aurora Srl','Via Roma','10','00100','Roma (RM)','Italia','01234567890','01234567890');" &
+               "INSERT INTO Anagrafica (RagioneSociale,Cognome,Nome,CodiceFiscale,Piva,ResVia,ResN,ResCap,ResCitta,ResProvincia,ResStato) VALUES ('Comune di Roma','','','','02438750586','Via del Campidoglio','1','00186','Roma','RM','Italia');" &
+               "INSERT INTO Fatture (Numero,Giorno,Mese,Anno,Pagamento,ST,SIN,SIM,ARTIVA,Numerazione,IPC,MarchioCE) VALUES (1," & oggi.Day & "," & oggi.Month & "," & oggi.Year & ",'Contanti','0','0','0','',' ',0,'NO');" &
+               "INSERT INTO IntestazioneFattura (Fattura,Nome,Via,N,CAP,Citta,Stato,Piva,CF) SELECT max(ID),'Ottica Aurora Srl','Via Roma','10','00100','Roma (RM)','Italia','01234567890','01234567890' FROM Fatture;" &
+               "INSERT INTO ClienteFattura (Fattura,RagSociale,Cognome,Nome,Via,N,CAP,Città,Piva,CF,Stato,Provincia,Intestazione) SELECT max(ID),'Comune di Roma','','','Via del Campidoglio','1','00186','Roma','02438750586','','Italia','RM','R' FROM Fatture;" &
+               "INSERT INTO ContenutoFattura (Fattura,Descrizione,Un,Quantità,PrezzoUni,AliquotaIVA,Sconto,CODICE,Prez3) SELECT max(ID),'Montatura Aurora','PZ',1,100,22,0,'M01',0.22 FROM Fatture;" &
+               "INSERT INTO ContenutoFattura (Fattura,Descrizione,Un,Quantità,PrezzoUni,AliquotaIVA,Sconto,CODICE,Prez3) SELECT max(ID),'Lenti progressive','PZ',2,150,22,0,'L01',0.22 FROM Fatture;")
+    End Sub
+
+    ' The same on MariaDB (the remote database of the MySQL mode), as zInsFattura writes them.
+    Private Sub FatturaEmessaSuMariaDB()
+        Dim oggi As Date = Date.Today
+        Using cn As New MySql.Data.MySqlClient.MySqlConnection("Data Source=127.0.0.1;Database=contabilita;User=ottica;Password=ottica;CharSet=utf8mb4;")
+            cn.Open()
+            For Each sql As String In {"INSERT INTO DatiFatture (ID,Nome,Via,N,CAP,Citta,Stato,Piva,CF) VALUES (0,'Ottica Aurora Srl','Via Roma','10','00100','Roma (RM)','Italia','01234567890','01234567890')",
+                                       "INSERT INTO Anagrafica (RagioneSociale,Cognome,Nome,CodiceFiscale,Piva,ResVia,ResN,ResCap,ResCitta,ResProvincia,ResStato) VALUES ('Comune di Roma','','','','02438750586','Via del Campidoglio','1','00186','Roma','RM','Italia')",
+                                       "INSERT INTO Fatture (Numero,Giorno,Mese,Anno,Pagamento,ST,SIN,SIM,ARTIVA,Numerazione,IPC,MarchioCE) VALUES (1," & oggi.Day & "," & oggi.Month & "," & oggi.Year & ",'Contanti','0','0','0','',' ',0,'NO')",
+                                       "INSERT INTO ClienteFattura (Fattura,RagSociale,Cognome,Nome,Via,N,CAP,Città,Piva,CF,Stato,Provincia,Intestazione) SELECT max(ID),'Comune di Roma','','','Via del Campidoglio','1','00186','Roma','02438750586','','Italia','RM','R' FROM Fatture",
+                                       "INSERT INTO ContenutoFattura (Fattura,Descrizione,Un,Quantità,PrezzoUni,AliquotaIVA,Sconto,CODICE,Prez3) SELECT max(ID),'Montatura Aurora','PZ',1,100,22,0,'M01',0.22 FROM Fatture",
+                                       "INSERT INTO ContenutoFattura (Fattura,Descrizione,Un,Quantità,PrezzoUni,AliquotaIVA,Sconto,CODICE,Prez3) SELECT max(ID),'Lenti progressive','PZ',2,150,22,0,'L01',0.22 FROM Fatture"}
+                Call New MySql.Data.MySqlClient.MySqlCommand(sql, cn).ExecuteNonQuery()
+            Next
+        End Using
+    End Sub
+
+    ' The first row of a query on MariaDB, its values joined with "|".
+    Private Function SuMariaDB(ByVal sql As String) As String
+        Using cn As New MySql.Data.MySqlClient.MySqlConnection("Data Source=127.0.0.1;Database=contabilita;User=ottica;Password=ottica;CharSet=utf8mb4;")
+            cn.Open()
+            Using rd As MySql.Data.MySqlClient.MySqlDataReader = New MySql.Data.MySqlClient.MySqlCommand(sql, cn).ExecuteReader()
+                rd.Read()
+                Return String.Join("|", Enumerable.Range(0, rd.FieldCount).Select(Function(i) rd(i).ToString()))
+            End Using
+        End Using
+    End Function
+
+    ' The button of the form pressed as its user presses it: the tab pages that hold it brought to
+    ' the front first.
+    Private Sub Clicca(ByVal form As Form, ByVal nome As String)
+        Dim pulsante As Button = Casella(form, nome)
+        Dim c As Control = pulsante
+        Do While c.Parent IsNot Nothing
+            If TypeOf c Is TabPage Then CType(c.Parent, TabControl).SelectedTab = c
+            c = c.Parent
+        Loop
+        Assert.IsTrue(pulsante.Visible AndAlso pulsante.Enabled, nome & " visible")
+        pulsante.PerformClick()
+    End Sub
+
+    ' A row of the grid clicked, as its user clicks it.
+    Private Sub Seleziona(ByVal form As Form, ByVal nome As String, ByVal riga As Integer)
+        Dim griglia As DataGridView = Casella(form, nome)
+        griglia.CurrentCell = griglia.Item(1, riga)
+        GetType(DataGridView).GetMethod("OnCellClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(griglia, New Object() {New DataGridViewCellEventArgs(1, riga)})
+    End Sub
+
+    ' A timer that answers the folder dialogs with the folder they propose (OK) and the file
+    ' dialogs with the file that file() gives, as a user picks them. The test stops it.
+    Private Function RispondiDialoghi(ByVal file As Func(Of String)) As Timer
+        Dim timer As New Timer With {.Interval = 200}
+        AddHandler timer.Tick, Sub()
+                                   For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                                       If f.GetType().Name <> "DialogForm" OrElse Not f.Visible Then Continue For
+                                       Dim apri As Button = f.Controls.OfType(Of Button).FirstOrDefault(Function(b) b.Text = "Open")
+                                       If apri Is Nothing Then
+                                           f.DialogResult = DialogResult.OK
+                                       Else
+                                           f.Controls.OfType(Of ComboBox).First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = file()
+                                           apri.PerformClick()
+                                       End If
+                                   Next
+                               End Sub
+        timer.Start()
+        Return timer
+    End Function
+
+End Class
