@@ -306,6 +306,7 @@ Public Class Fornitori
         End Try
     End Sub
 
+    ' The same week on MariaDB, from the Anagrafiche > Scadenzario item (zScadenzario).
     <Test>
     Public Sub zScadenzarioSettimanaleSuMariaDB()
         Dim messaggi As New List(Of String)
@@ -313,7 +314,7 @@ Public Class Fornitori
         Try
             PassaAMySql(principale)
             ScadenzePerPeriodi(True)
-            Dim elenco As DataGridView = Periodo(principale, "SettimanaleToolStripMenuItem", "zScadenzario")
+            Dim elenco As DataGridView = Periodo(principale, "ScadenzarioToolStripMenuItem", "zScadenzario")
             Assert.AreEqual("13/06/2022 Lun", Righe(elenco))
             Premi(Modulo("zScadenzario"), "Button2")
             Assert.AreEqual("20/06/2022 Lun2", Righe(elenco))

@@ -79,6 +79,8 @@ Partial Class InsFornitore
         Me.TextBox23 = New System.Windows.Forms.TextBox()
         Me.Label27 = New System.Windows.Forms.Label()
         Me.TextBox24 = New System.Windows.Forms.TextBox()
+        Me.Label29 = New System.Windows.Forms.Label()
+        Me.ComboBox1 = New System.Windows.Forms.ComboBox()
         Me.Label28 = New System.Windows.Forms.Label()
         Me.TextBox26 = New System.Windows.Forms.TextBox()
         Me.Button1 = New System.Windows.Forms.Button()
@@ -518,12 +520,30 @@ Partial Class InsFornitore
         Me.TextBox24.Size = New System.Drawing.Size(250, 20)
         Me.TextBox24.TabIndex = 56
         '
+        'Label29
+        '
+        Me.Label29.AutoSize = True
+        Me.Label29.Location = New System.Drawing.Point(460, 228)
+        Me.Label29.Name = "Label29"
+        Me.Label29.TabIndex = 57
+        Me.Label29.Text = "Fornitore"
+        Me.Label29.Visible = False
+        '
+        'ComboBox1
+        '
+        Me.ComboBox1.Location = New System.Drawing.Point(565, 225)
+        Me.ComboBox1.Name = "ComboBox1"
+        Me.ComboBox1.Size = New System.Drawing.Size(295, 21)
+        Me.ComboBox1.TabIndex = 58
+        Me.ComboBox1.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.ComboBox1.Visible = False
+        '
         'Label28
         '
         Me.Label28.AutoSize = True
         Me.Label28.Location = New System.Drawing.Point(460, 425)
         Me.Label28.Name = "Label28"
-        Me.Label28.TabIndex = 57
+        Me.Label28.TabIndex = 59
         Me.Label28.Text = "Note"
         '
         'TextBox26
@@ -532,7 +552,7 @@ Partial Class InsFornitore
         Me.TextBox26.Multiline = True
         Me.TextBox26.Name = "TextBox26"
         Me.TextBox26.Size = New System.Drawing.Size(400, 85)
-        Me.TextBox26.TabIndex = 58
+        Me.TextBox26.TabIndex = 60
         Me.TextBox26.ScrollBars = System.Windows.Forms.ScrollBars.Vertical
         '
         'Button1
@@ -540,7 +560,7 @@ Partial Class InsFornitore
         Me.Button1.Location = New System.Drawing.Point(12, 480)
         Me.Button1.Name = "Button1"
         Me.Button1.Size = New System.Drawing.Size(440, 35)
-        Me.Button1.TabIndex = 59
+        Me.Button1.TabIndex = 61
         Me.Button1.Text = "SALVA"
         Me.Button1.UseVisualStyleBackColor = True
         '
@@ -552,6 +572,8 @@ Partial Class InsFornitore
         Me.Controls.Add(Me.Button1)
         Me.Controls.Add(Me.TextBox26)
         Me.Controls.Add(Me.Label28)
+        Me.Controls.Add(Me.ComboBox1)
+        Me.Controls.Add(Me.Label29)
         Me.GroupBox2.Controls.Add(Me.TextBox24)
         Me.GroupBox2.Controls.Add(Me.Label27)
         Me.GroupBox2.Controls.Add(Me.TextBox23)
@@ -676,6 +698,8 @@ Partial Class InsFornitore
     Friend WithEvents TextBox23 As System.Windows.Forms.TextBox
     Friend WithEvents Label27 As System.Windows.Forms.Label
     Friend WithEvents TextBox24 As System.Windows.Forms.TextBox
+    Friend WithEvents Label29 As System.Windows.Forms.Label
+    Friend WithEvents ComboBox1 As System.Windows.Forms.ComboBox
     Friend WithEvents Label28 As System.Windows.Forms.Label
     Friend WithEvents TextBox26 As System.Windows.Forms.TextBox
     Friend WithEvents Button1 As System.Windows.Forms.Button
