@@ -29,6 +29,11 @@ Public Class Fornitori
             Premi(principale, "AnagraficaFornitoriToolStripMenuItem")
             Premi(Modulo(z & "AnagraficaFornitori"), "Button1")
             Dim scheda As Form = Modulo(z & "InsFornitore")
+            ' With neither its name nor its toll-free number, nothing is saved.
+            Scrivi(scheda, "TextBox13", "06 1234567")
+            Premi(scheda, "Button1")
+            Assert.AreEqual("Inserire almeno il campo Ragione Sociale o Num Verde.", messaggi.Last())
+            Assert.AreEqual("0", Leggi(remoto, "SELECT count(*) FROM Fornitori"))
             Scrivi(scheda, "TextBox1", "Lenti Srl", "TextBox13", "06 1234567", "TextBox8", "Roma", "TextBox19", "Milano", "TextBox26", "Consegna il giovedì")
             Premi(scheda, "Button1")
             Assert.AreEqual("Il fornitore è stato inserito.", messaggi.Last())
@@ -279,6 +284,33 @@ Public Class Fornitori
         Assert.IsFalse(IO.File.Exists(IO.Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
     End Sub
 
+    ' The daily agenda's deadlines not done (the days before tomorrow that hold one), and its filter
+    ' on a field: Tipo "Visita" leaves one day, which the list then shows.
+    <Test>
+    Public Sub ScadenzarioGiornalieroScadenzeNonFatteEFiltro()
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Try
+            Sqlite("Database.mdb", "INSERT INTO Scadenzario (Data,Orario,Campo1,Campo2,Campo4,Fatto) VALUES ('2022-06-13 00:00:00',9,'Mario','Ordine','Negozio','N'),('2022-06-20 00:00:00',10,'Mario','Visita','Verdi Luca','N'),('2022-06-21 00:00:00',11,'Mario','Visita','Rossi','S')")
+            Premi(principale, "GiornalieroToolStripMenuItem")
+            Dim agenda As Form = Modulo("ScadenzarioG")
+            Dim giorni As ComboBox = Casella(agenda, "ComboBox3")
+            Assert.AreEqual("2", Casella(agenda, "Label12").Text)
+            Dim filtro As ComboBox = Casella(agenda, "ComboBox4")
+            filtro.SelectedIndex = filtro.Items.IndexOf("Tipo")
+            Scrivi(agenda, "TextBox9", "Visita")
+            Premi(agenda, "Button8")
+            Assert.AreEqual("Disattiva|1", Casella(agenda, "Button8").Text & "|" & Casella(agenda, "Label12").Text)
+            giorni.SelectedIndex = 0
+            Premi(agenda, "Button11")
+            Dim elenco As DataGridView = Griglia(agenda, "DataGridView2")
+            Assert.AreEqual("Da: Mario A: Verdi Luca", elenco.Rows.Cast(Of DataGridViewRow).Single().Cells(4).Value)
+            Assert.AreEqual(#6/20/2022#, CType(Casella(agenda, "DateTimePicker1"), DateTimePicker).Value.Date)
+        Finally
+            Esci(principale)
+        End Try
+    End Sub
+
     ' Scadenzario > Settimanale, Mensile, Annuale: the appointments of the week, month and year of
     ' the day chosen, the next week's, and the card of an appointment's client.
     <Test>
@@ -404,6 +436,10 @@ Public Class Fornitori
                  ' The load's module check (ControlloIntegrità "Merce") belongs to the licence; the form is opened behind it.
                  Dim carico As Form = Apri("CaricoPerRemoto")
                  Assert.AreEqual({"Negozio Milano"}, CType(Casella(carico, "ComboBox1"), ComboBox).Items.Cast(Of String).ToArray())
+                 Scrivi(carico, "TextBox1", "9999")
+                 Premi(carico, "Button1")
+                 Assert.AreEqual("Nessuna merce con questo codice.", messaggi.Last())
+                 Assert.IsFalse(CType(Casella(carico, "Button2"), Button).Enabled)
                  Scrivi(carico, "TextBox1", "8001")
                  Premi(carico, "Button1")
                  Assert.AreEqual("Montatura Rossa", Casella(carico, "TextBox2").Text)
