@@ -203,6 +203,37 @@ Public Class Fornitori
         Assert.IsFalse(IO.File.Exists(IO.Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
     End Sub
 
+    ' Anagrafiche > Rubrica Telefonica: a double click on a supplier or an employee found opens its
+    ' card (SchedaFornitore, SchedaDipendente).
+    <Test>
+    Public Sub RubricaTelefonicaApreLeSchedeDiFornitoreEDipendente()
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Try
+            Sqlite("Database.mdb", "INSERT INTO Fornitori (RagioneSociale,Cognome,Nome,DataNascita,Tel1) VALUES ('Lenti Srl','800 123','C12','2000-01-01 00:00:00','06 1234567')")
+            Sqlite("Database.mdb", "INSERT INTO Dipendenti (RagioneSociale,Cognome,Nome,Tel1) VALUES ('','Bianchi','Anna','06 7654321')")
+            Premi(principale, "RubricaTelefonicaToolStripMenuItem")
+            Dim rubrica As Form = Modulo("RubricaTelefonica")
+            CType(Casella(rubrica, "CheckBox2"), CheckBox).Checked = True ' FORNITORI
+            CType(Casella(rubrica, "CheckBox3"), CheckBox).Checked = True ' DIPENDENTI
+            Premi(rubrica, "Button1")
+            Dim trovati As DataGridView = Griglia(rubrica, "DataGridView4")
+            For Each scheda As String() In {({"FORNITORE", "SchedaFornitore", "TextBox13", "06 1234567"}), ({"DIPENDENTE", "SchedaDipendente", "TextBox2", "Bianchi"})}
+                Dim riga As Integer = trovati.Rows.Cast(Of DataGridViewRow).Single(Function(r) r.Cells(1).Value.Equals(scheda(0))).Index
+                trovati.CurrentCell = trovati.Item(2, riga)
+                rubrica.GetType().GetMethod("DataGridView4_CellDoubleClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(rubrica, New Object() {trovati, New DataGridViewCellEventArgs(2, riga)})
+                Dim aperta As Form = Modulo(scheda(1))
+                Assert.IsTrue(aperta.Visible, scheda(1))
+                Assert.AreEqual(scheda(3), Casella(aperta, scheda(2)).Text, scheda(1))
+                aperta.Close()
+            Next
+            Assert.AreEqual(0, messaggi.Count, String.Join(" / ", messaggi))
+        Finally
+            Esci(principale)
+        End Try
+        Assert.IsFalse(IO.File.Exists(IO.Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+    End Sub
+
     ' Anagrafiche > Calendario: the year from this month on, today marked.
     <Test>
     Public Sub CalendarioMostraLAnno()

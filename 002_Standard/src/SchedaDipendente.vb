@@ -20,9 +20,8 @@ Public Class SchedaDipendente
     End Function
 
     Protected Overrides Function Scelto() As Integer
-        Dim rubrica As Form = If(Remoto(), zRubricaTelefonica, RubricaTelefonica)
-        If rubrica.Visible Then Return IDScelto(rubrica, "DataGridView4")
-        Return MyBase.Scelto()
+        If Elenco().Visible Then Return MyBase.Scelto()
+        Return IDScelto(If(Remoto(), zRubricaTelefonica, RubricaTelefonica), "DataGridView4")
     End Function
 
 End Class

@@ -8,7 +8,12 @@ Public Class SchedaFornitore
     End Sub
 
     Private Sub SchedaFornitore_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        ID = AnagraficaFornitori.DataGridView1.Item(0, AnagraficaFornitori.DataGridView1.CurrentRow.Index).Value
+        ' From the register (VISUALIZZA LA SCHEDA) its chosen row; else the phone book's found one.
+        If AnagraficaFornitori.Visible Then
+            ID = AnagraficaFornitori.DataGridView1.Item(0, AnagraficaFornitori.DataGridView1.CurrentRow.Index).Value
+        Else
+            ID = RubricaTelefonica.DataGridView4.Item(0, RubricaTelefonica.DataGridView4.CurrentRow.Index).Value
+        End If
         AnagraficaFornitori.Close()
         TextBox35.Text = ID
 
