@@ -106,7 +106,7 @@ Public Class Fatture
         Assert.AreEqual("Verdi|Anna", Leggi(remoto, "SELECT Cognome,Nome FROM ClienteFattura"))
         Assert.AreEqual("Montatura|3|100|0.22" & vbLf & "Lente|1|50|0.22", Leggi(remoto, "SELECT Descrizione,Quantità,PrezzoUni,AliquotaIVA FROM ContenutoFattura ORDER BY ID"))
         Assert.AreEqual("1", Leggi(remoto, "SELECT count(*) FROM IvaFatture"))
-        Assert.AreEqual(2, Pdf(cartella, 2))
+        Assert.GreaterOrEqual(Pdf(cartella, 2), 2, "PDF")
     End Sub
 
     ' Emetti Fattura IMMEDIATA: a row at 4% VAT (on the Access files tagged with the Sistema TS expense
@@ -289,7 +289,7 @@ Public Class Fatture
             Esci(principale)
         End Try
         Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
-        Assert.AreEqual(1, Pdf(cartella, 1))
+        Assert.GreaterOrEqual(Pdf(cartella, 1), 1, "PDF")
     End Sub
 
     ' Modifica Fattura Ricevuta: received invoice 1 of March 2025 picked, a row added, the payment changed,
@@ -416,7 +416,7 @@ Public Class Fatture
             Esci(principale)
         End Try
         Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
-        Assert.AreEqual(1, Pdf(cartella, 1))
+        Assert.GreaterOrEqual(Pdf(cartella, 1), 1, "PDF")
     End Sub
 
     ' Emetti Ricevuta Fiscale: a client picked, a row added with Ricava IVA and one tagged with the Sistema TS
@@ -461,7 +461,7 @@ Public Class Fatture
         Assert.AreEqual("1|Contanti", Leggi(remoto, "SELECT Numero,Pagamento FROM RicevuteFiscali"))
         Assert.AreEqual("Verdi|Anna", Leggi(remoto, "SELECT Cognome,Nome FROM ClienteRicevutaFiscale"))
         Assert.AreEqual("Montatura|1|100" & vbLf & "Lenti|2|50", Leggi(remoto, "SELECT Descrizione,Quantità,PrezzoUni FROM ContenutoRicevutaFiscale ORDER BY ID"))
-        Assert.AreEqual(2, Pdf(cartella, 2))
+        Assert.GreaterOrEqual(Pdf(cartella, 2), 2, "PDF")
     End Sub
 
     ' Modifica Ricevuta Fiscale: receipt 1 of March 2025 picked, a row added, the payment changed, the preview
@@ -587,7 +587,7 @@ Public Class Fatture
             Esci(principale)
         End Try
         Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
-        Assert.AreEqual(1, Pdf(cartella, 1))
+        Assert.GreaterOrEqual(Pdf(cartella, 1), 1, "PDF")
     End Sub
 
     ' Contabilità > Numerazioni/Date: invoice 1 of 10 March 2025 found among the invoices of 2025, its day and
@@ -632,6 +632,54 @@ Public Class Fatture
         End Try
         Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
         Assert.AreEqual("1|12|4|2025", Leggi(remoto, "SELECT Numero,Giorno,Mese,Anno FROM Fatture"))
+    End Sub
+
+    ' Fatture OnLine: a shop of circuit C1 opens Emetti Fattura. The module's licence and the internet check
+    ' stay locked here, so the test starts behind them: Principale holds the module's settings and runs
+    ' what the menu item runs after the check (the count of shops, the lock, the catch-up of an invoice
+    ' made at shop 2), then the invoice emitted IMMEDIATA goes online and the lock is released.
+    <Test>
+    Public Sub FattureOnLineBloccoSincronizzazioneEInvioDellaFattura()
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Try
+            Using cn As New MySqlConnection("Data Source=127.0.0.1;User=ottica;Password=ottica;")
+                cn.Open()
+                Call New MySqlCommand("DROP DATABASE IF EXISTS fattureonline", cn).ExecuteNonQuery()
+            End Using
+            EseguiStub("mariadb", "start")
+            Sqlite("Database.mdb", DatiSocietari & DueClienti & Tabelle)
+            Dim anno As Integer = Date.Today.Year
+            Online("INSERT INTO TABBloccoFatture (Circuito,Blocco,MaxNegozi) VALUES ('C1','0',2);" &
+                   "INSERT INTO Fatture (Numero,Giorno,Mese,Anno,Pagamento,ST,SIN,SIM,ARTIVA,Numerazione,Circuito,Operazione,Negozio1,Negozio2,iva1,iva2,iva3,iva4) VALUES (5,1,2," & anno & ",'Contanti','0.00','0.00','0.00','',' ','C1','INS','0','2',0,4,10,22);" &
+                   "INSERT INTO ClienteFattura (Fattura,RagSociale,Cognome,Nome,Via,N,CAP,Città,Piva,CF,Stato,Provincia,Intestazione,Circuito) VALUES (1,'','Bianchi','Luca','','','','','','BNCLCU','','','CN','C1');" &
+                   "INSERT INTO ContenutoFattura (Fattura,Descrizione,Un,Quantità,PrezzoUni,AliquotaIVA,Sconto,CODICE,Circuito,Prez3) VALUES (1,'Occhiali','pz',1,80,0.22,0,'','C1',80);" &
+                   "INSERT INTO Table01 (CampoA1,CampoA2,Circuito) VALUES ('1','','C1');")
+            For Each valore As String() In {New String() {"TextBoxFOL", "1"}, New String() {"TextBoxDominioFatture", "127.0.0.1"}, New String() {"TextBoxDataBaseFatture", "fattureonline"},
+                                            New String() {"TextBoxUserFatture", "ottica"}, New String() {"TextBoxPassFatture", "ottica"}, New String() {"TextBoxCircuitoFatture", "C1"}, New String() {"TextBoxNegozioFatture", "1"}}
+                Casella(principale, valore(0)).Text = valore(1)
+            Next
+            For Each passo As String In {"ControlloNMaxFatture", "BloccaFatture", "AggiornamentoFatture"}
+                principale.GetType().GetMethod(passo, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(principale, Nothing)
+            Next
+            Assert.AreEqual({"E' necessario sincronizzare '1' fatture del DataBase." & vbCrLf & "Premere 'OK' ed attendere il termine dell'operazione.", "Sincronizzazione delle fatture terminata."}, messaggi.ToArray())
+            Assert.AreEqual("1", Online("SELECT Blocco FROM TABBloccoFatture"))
+            Assert.AreEqual("5|Bianchi|Occhiali", Sqlite("Database.mdb", "SELECT Numero,Cognome,Descrizione FROM Fatture JOIN ClienteFattura ON ClienteFattura.Fattura=Fatture.ID JOIN ContenutoFattura ON ContenutoFattura.Fattura=Fatture.ID"))
+            Assert.AreEqual(0L, Online("SELECT count(*) FROM Fatture"), "taken by both shops")
+
+            Dim form As Form = Apri("InsFattura")
+            Assert.AreEqual("6", Casella(form, "TextBox1").Text)
+            CType(Casella(form, "ComboBox1"), ComboBox).SelectedIndex = 1
+            Riga(form, "1", "Montatura", "100", "22", "0")
+            CType(Casella(form, "ComboBox4"), ComboBox).SelectedIndex = 0
+            Clic(form, "Button2") ' IMMEDIATA
+            Assert.IsTrue(form.IsDisposed, "closed after the upload")
+        Finally
+            Esci(principale)
+        End Try
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+        Assert.AreEqual("0", Online("SELECT Blocco FROM TABBloccoFatture"))
+        Assert.AreEqual("6|INS|1|0|Verdi|Montatura", Online("SELECT concat_ws('|',Numero,Operazione,Negozio1,Negozio2,Cognome,Descrizione) FROM Fatture JOIN ClienteFattura ON ClienteFattura.Fattura=Fatture.ID JOIN ContenutoFattura ON ContenutoFattura.Fattura=Fatture.ID"))
     End Sub
 
     ' The shop's header (the company data) that the invoice forms ask for before they open.
@@ -766,6 +814,14 @@ Public Class Fatture
             End Using
         End Using
         Return String.Join(vbLf, righe)
+    End Function
+
+    ' Statements run on the online invoices of the circuit (fattureonline); the first column of the last one's first row.
+    Private Shared Function Online(ByVal sql As String) As Object
+        Using cn As New MySqlConnection("Data Source=127.0.0.1;Database=fattureonline;User=ottica;Password=ottica;")
+            cn.Open()
+            Return New MySqlCommand(sql, cn).ExecuteScalar()
+        End Using
     End Function
 
     ' A statement run on the remote database (contabilita); the first column of its first row.

@@ -290,6 +290,10 @@ Partial Public Class FatturePA
 
 
     Private Sub UpFatturaOnLine()
+        ' Each invoice just saved (a row: number, date as yyyy-MM-dd, series) goes to the circuit's online invoices.
+        For i As Integer = 0 To DataGridView1.RowCount - 1
+            Principale.InviaFatturaOnLine(DataGridView1(5, i).Value, DataGridView1(4, i).Value.ToString.Substring(0, 4), DataGridView1(6, i).Value & "")
+        Next
     End Sub
 
     Private Sub SbloccaFattureOnline()
