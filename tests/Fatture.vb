@@ -292,6 +292,43 @@ Public Class Fatture
         Assert.GreaterOrEqual(Pdf(cartella, 1), 1, "PDF")
     End Sub
 
+    ' Registra Fattura Ricevuta (MariaDB): the second supplier picked, two rows, the supplier's own number and
+    ' the payment given, then EMETTI FATTURA: header, supplier, rows and rates written under register number 1
+    ' of the year, and the next number offered.
+    <Test>
+    Public Sub zInsFatturaRRegistraUnaFatturaConDueRighe()
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Try
+            PassaAMySql(principale)
+            Scrivi(True, DatiSocietari & DueFornitori & Tabelle)
+            messaggi.Clear()
+            Premi(principale, "ToolStripMenuItem12")
+            Dim form As Form = Modulo("zInsFatturaR")
+            Attendi(Function() form.Visible)
+            Assert.AreEqual("1", Casella(form, "TextBox1").Text)
+            Scegli(form, "ComboBox1", "Montature Spa")
+            Assert.AreEqual("02222222222", Casella(form, "TextBox8").Text)
+            Riga(form, "2", "Montatura", "50", "22", "0")
+            Riga(form, "1", "Astuccio", "10", "22", "0")
+            Casella(form, "TextBox24").Text = "F-88"
+            Scegli(form, "ComboBox4", "Bonifico")
+            Clic(form, "Button6") ' EMETTI FATTURA
+            Assert.Contains("Fattura registrata", messaggi)
+            Assert.AreEqual("2", Casella(form, "TextBox1").Text)
+        Finally
+            Esci(principale)
+        End Try
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+        Dim oggi As Date = Date.Today
+        Dim fattura As String = Leggi(True, "SELECT ID FROM FattureR")
+        Assert.AreEqual("1|F-88|" & oggi.Day & "|" & oggi.Month & "|" & oggi.Year & "|Bonifico|", Leggi(True, "SELECT Numero,NumeroRBis,Giorno,Mese,Anno,Pagamento,Numerazione FROM FattureR"))
+        Assert.AreEqual(fattura & "|Montature Spa|02222222222", Leggi(True, "SELECT Fattura,RagSociale,Piva FROM ClienteFatturaR"))
+        Assert.AreEqual(fattura & "|Ottica Prova", Leggi(True, "SELECT Fattura,Nome FROM IntestazioneFatturaR"))
+        Assert.AreEqual("0|4|10|22", Leggi(True, "SELECT IVA1,IVA2,IVA3,IVA4 FROM IvaFattureR WHERE IDFattura=" & fattura))
+        Assert.AreEqual("Montatura|pz|2|50|0.22" & vbLf & "Astuccio|pz|1|10|0.22", Leggi(True, "SELECT Descrizione,Un,Quantità,PrezzoUni,AliquotaIVA FROM ContenutoFatturaR WHERE Fattura=" & fattura & " ORDER BY ID"))
+    End Sub
+
     ' Modifica Fattura Ricevuta: received invoice 1 of March 2025 picked, a row added, the payment changed,
     ' the preview looked at, then MODIFICA.
     <Test>

@@ -14,7 +14,7 @@ Partial Public Class InsFatturaR
     Friend WithEvents TextBox12 As System.Windows.Forms.TextBox
     Friend WithEvents TextBox10 As System.Windows.Forms.TextBox
 
-    Private Sub TextBox10_Leave(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TextBox10_Leave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox10.Leave
         If TextBox10.Text = "" Then
             TextBox10.Text = ""
         End If
@@ -37,7 +37,7 @@ Partial Public Class InsFatturaR
     ''' while the box is empty, so a sign can only be typed as the first character. Extra commas are
     ''' caught on Leave.
     ''' </summary>
-    Private Sub TextBox12_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub TextBox12_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox12.KeyPress
         If TextBox12.Text.Length = 0 Then
             If Not IsNumeric(e.KeyChar) And Not Asc(e.KeyChar) = 45 And Not Asc(e.KeyChar) = 8 And Not Asc(e.KeyChar) = 44 Then
                 e.Handled = True
@@ -53,7 +53,7 @@ Partial Public Class InsFatturaR
     ''' <summary>
     ''' An empty amount falls back to "0,00". More than one comma clears the box and warns the user.
     ''' </summary>
-    Private Sub TextBox12_Leave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TextBox12_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox12.Leave
         If TextBox12.Text = "" Then
             TextBox12.Text = "0,00"
         End If
@@ -73,7 +73,7 @@ Partial Public Class InsFatturaR
     ''' Clears the "0,00" placeholder on click so typing doesn't append to it. Leave puts it back if
     ''' nothing is entered.
     ''' </summary>
-    Private Sub TextBox12_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub TextBox12_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBox12.MouseClick
         If TextBox12.Text = "0,00" Then
             TextBox12.Text = ""
         End If
@@ -83,13 +83,13 @@ Partial Public Class InsFatturaR
     ''' <summary>
     ''' Unlike TextBox12, there is no minus key here, so this amount cannot be typed as negative.
     ''' </summary>
-    Private Sub TextBox14_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub TextBox14_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox14.KeyPress
         If Not IsNumeric(e.KeyChar) And Not Asc(e.KeyChar) = 8 And Not Asc(e.KeyChar) = 44 Then
             e.Handled = True
         End If
     End Sub
 
-    Private Sub TextBox14_Leave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TextBox14_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox14.Leave
         If TextBox14.Text = "" Then
             TextBox14.Text = "0,00"
         End If
@@ -106,7 +106,7 @@ Partial Public Class InsFatturaR
 
     End Sub
 
-    Private Sub TextBox14_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub TextBox14_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBox14.MouseClick
         If TextBox14.Text = "0,00" Then
             TextBox14.Text = ""
         End If
@@ -116,7 +116,7 @@ Partial Public Class InsFatturaR
     ''' Order matters: the totals read the row that inserisciriga has just appended, and the padding
     ''' must run last because the totals are written back as numbers without trailing zeros.
     ''' </summary>
-    Private Sub Button5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button5.Click
 
         numerofattura()
 

@@ -8,7 +8,7 @@ Partial Public Class zInsFatturaR
     Inherits System.Windows.Forms.Form
 
 
-    Private Sub TextBox10_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub TextBox10_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox10.KeyPress
 
         ' Only digits, backspace and the comma are accepted here. A minus sign cannot be typed in
         ' this box.
@@ -18,7 +18,7 @@ Partial Public Class zInsFatturaR
         End If
     End Sub
 
-    Private Sub TextBox10_Leave(sender As Object, e As System.EventArgs)
+    Private Sub TextBox10_Leave(sender As Object, e As System.EventArgs) Handles TextBox10.Leave
 
         If TextBox10.Text = "" Then
             TextBox10.Text = ""
@@ -35,7 +35,7 @@ Partial Public Class zInsFatturaR
         End If
     End Sub
 
-    Private Sub TextBox12_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub TextBox12_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox12.KeyPress
         If TextBox12.Text.Length = 0 Then
             ' The minus sign (45) is accepted only while the box is empty. Backspace (8) and the
             ' comma used as the decimal separator (44) are always accepted.
@@ -51,7 +51,7 @@ Partial Public Class zInsFatturaR
 
     End Sub
 
-    Private Sub TextBox12_Leave(sender As Object, e As System.EventArgs)
+    Private Sub TextBox12_Leave(sender As Object, e As System.EventArgs) Handles TextBox12.Leave
 
         ' An empty amount is replaced with the "0,00" placeholder. The MouseClick handler clears
         ' that placeholder again when the user clicks in the box.
@@ -68,7 +68,7 @@ Partial Public Class zInsFatturaR
         End If
     End Sub
 
-    Private Sub TextBox12_MouseClick(sender As Object, e As System.Windows.Forms.MouseEventArgs)
+    Private Sub TextBox12_MouseClick(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles TextBox12.MouseClick
         ' Only the untouched placeholder is cleared. Any other value is kept so the user can edit
         ' it.
         If TextBox12.Text = "0,00" Then
@@ -77,14 +77,14 @@ Partial Public Class zInsFatturaR
     End Sub
 
 
-    Private Sub TextBox14_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub TextBox14_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox14.KeyPress
         If Not IsNumeric(e.KeyChar) And Not Asc(e.KeyChar) = 8 And Not Asc(e.KeyChar) = 44 Then
             e.Handled = True
 
         End If
     End Sub
 
-    Private Sub TextBox14_Leave(sender As Object, e As System.EventArgs)
+    Private Sub TextBox14_Leave(sender As Object, e As System.EventArgs) Handles TextBox14.Leave
 
         If TextBox14.Text = "" Then
             TextBox14.Text = "0,00"
@@ -99,13 +99,13 @@ Partial Public Class zInsFatturaR
         End If
     End Sub
 
-    Private Sub TextBox14_MouseClick(sender As Object, e As System.Windows.Forms.MouseEventArgs)
+    Private Sub TextBox14_MouseClick(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles TextBox14.MouseClick
         If TextBox14.Text = "0,00" Then
             TextBox14.Text = ""
         End If
     End Sub
 
-    Private Sub Button5_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub Button5_Click(sender As System.Object, e As System.EventArgs) Handles Button5.Click
 
         numerofattura()
 
@@ -330,6 +330,15 @@ Err:
     End Sub
 
 
+    ''' <summary>
+    ''' The register number restarts every year: the highest number of the year of the invoice's
+    ''' date, plus one.
+    ''' </summary>
     Private Sub numerofattura()
+        If objConnection.State = ConnectionState.Closed Then objConnection.Open()
+        Dim comando As New MySqlCommand("SELECT IFNULL(max(Numero),0) FROM FattureR WHERE Anno=@Anno AND Numerazione=''", objConnection)
+        comando.Parameters.AddWithValue("@Anno", DateTimePicker1.Value.Year)
+        TextBox1.Text = CInt(comando.ExecuteScalar()) + 1
+        objConnection.Close()
     End Sub
 End Class

@@ -130,7 +130,7 @@ Partial Public Class zInsFatturaR
         ComboBox3.Text = ""
     End Sub
 
-    Private Sub DataGridView1_CellClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
+    Private Sub DataGridView1_CellClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView1.CellClick
 
         ' Every cell read below must hold a value, or .ToString fails on that cell.
         If DataGridView1.RowCount = 0 Then
@@ -152,7 +152,7 @@ Partial Public Class zInsFatturaR
 
     End Sub
 
-    Private Sub DataGridView1_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub DataGridView1_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles DataGridView1.MouseDown
         Try
 
             ' Deletion acts on CurrentRow, which may differ from the row under the pointer.
@@ -262,7 +262,7 @@ Partial Public Class zInsFatturaR
         Next
     End Sub
 
-    Private Sub Button8_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button8_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button8.Click
         If MsgBox("Cancellare tutte le righe della fattura?", MsgBoxStyle.YesNo) = vbYes Then
             ' numerofattura runs before the lines and customer data are cleared.
             numerofattura()
@@ -299,13 +299,13 @@ Partial Public Class zInsFatturaR
         TextBox9.Text = "" 'tel
     End Sub
 
-    Private Sub ComboBox4_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub ComboBox4_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles ComboBox4.KeyPress
         ' Marking every key handled blocks typing, so the value changes only through list
         ' selection.
         e.Handled = True
     End Sub
 
-    Private Sub ComboBox4_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ComboBox4_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox4.SelectedIndexChanged
         ' Button6 is enabled only while both Button3 and Button5 are enabled.
         If Button3.Enabled = True And Button5.Enabled = True Then
             Button6.Enabled = True
@@ -315,7 +315,7 @@ Partial Public Class zInsFatturaR
 
         End If
     End Sub
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         PrintDialog1 = New PrintDialog()
         PrintDialog1.ShowDialog()
 

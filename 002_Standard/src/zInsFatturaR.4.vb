@@ -4,7 +4,7 @@ Imports MySql.Data.MySqlClient
 Partial Public Class zInsFatturaR
     Inherits System.Windows.Forms.Form
 
-    Private Sub Button9_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button9_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button9.Click
         Dim MERCE, MERCE2 As Double
         Dim aliquotadaapplicare As Integer
 
@@ -98,7 +98,7 @@ Partial Public Class zInsFatturaR
         End If
 
     End Sub
-    Private Sub Button10_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button10_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button10.Click
         ' And binds tighter than Or, so this reads (Button3 enabled And ComboBox4 set) Or
         ' TextBox20 set Or (TextBox21 And TextBox19 set).
         If Me.Button3.Enabled = True And Me.ComboBox4.Text <> "" Or (Me.TextBox20.Text <> "" Or Me.TextBox21.Text <> "" And Me.TextBox19.Text <> "") Then
@@ -332,7 +332,7 @@ Partial Public Class zInsFatturaR
             File.AppendAllText(Application.StartupPath & "\Error.log", DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbNewLine)
         End If
     End Sub
-    Private Sub ComboBox6_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ComboBox6_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox6.SelectedIndexChanged
         ' The connection is opened only for this lookup and closed again afterwards.
         If objConnection.State = ConnectionState.Closed Then objConnection.Open()
         ' Looks up the exemption wording for the selected ARTIVA code; only the first row read is
@@ -347,11 +347,11 @@ Partial Public Class zInsFatturaR
         objReader.Close()
         If objConnection.State = ConnectionState.Open Then objConnection.Close()
     End Sub
-    Private Sub ComboBox7_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub ComboBox7_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles ComboBox7.KeyPress
         ' Typed keys are swallowed, so the value can only be picked from the list.
         e.Handled = True
     End Sub
-    Private Sub ComboBox7_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ComboBox7_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox7.SelectedIndexChanged
         numerofattura()
     End Sub
 

@@ -11,7 +11,7 @@ Partial Public Class zInsFatturaR
     ''' If TextBox20 is filled but one of the others is empty, RadioButton1 is selected. If
     ''' TextBox20 is empty, RadioButton2 is selected.
     ''' </summary>
-    Private Sub TextBox20_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TextBox20_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox20.TextChanged
         If TextBox20.Text <> "" And TextBox19.Text <> "" And TextBox21.Text <> "" Then
             PictureBox3.Visible = True
             Label28.Visible = True
@@ -34,7 +34,7 @@ Partial Public Class zInsFatturaR
     ''' <summary>
     ''' Same rule as TextBox20_TextChanged, so that editing any of the three fields re-evaluates it.
     ''' </summary>
-    Private Sub TextBox19_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TextBox19_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox19.TextChanged
         If TextBox20.Text <> "" And TextBox19.Text <> "" And TextBox21.Text <> "" Then
             PictureBox3.Visible = True
             Label28.Visible = True
@@ -57,7 +57,7 @@ Partial Public Class zInsFatturaR
     ''' <summary>
     ''' Same rule as TextBox20_TextChanged.
     ''' </summary>
-    Private Sub TextBox21_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TextBox21_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox21.TextChanged
         If TextBox20.Text <> "" And TextBox19.Text <> "" And TextBox21.Text <> "" Then
             PictureBox3.Visible = True
             Label28.Visible = True
@@ -78,15 +78,15 @@ Partial Public Class zInsFatturaR
         End If
     End Sub
 
-    Private Sub Label24_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Label24_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Label24.Click
 
     End Sub
 
-    Private Sub TextBox24_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub TextBox24_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox24.KeyPress
 
     End Sub
 
-    Private Sub TextBox24_Leave(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TextBox24_Leave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox24.Leave
         ' Only trailing spaces are trimmed, so a field of spaces counts as empty and takes
         ' TextBox1's text.
         If TextBox24.Text.TrimEnd(" "c) <> "" Then
@@ -96,7 +96,7 @@ Partial Public Class zInsFatturaR
     End Sub
 #End Region
 
-    Private Sub DateTimePicker1_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub DateTimePicker1_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles DateTimePicker1.ValueChanged
         TextBox2.Text = CStr(DateTimePicker1.Value.Day & "/" & (DateTimePicker1.Value.Month) & "/" & DateTimePicker1.Value.Year)
         ' The date is written without zero padding. For example, day 5 and month 3 give "5/3/"
         ' followed by the year.

@@ -225,7 +225,7 @@ Partial Public Class zInsFatturaR
             End If
         End Try
     End Sub
-    Private Sub DataGridView1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub DataGridView1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DataGridView1.Click
         ' This only points the user to the entry fields when the grid has no rows. Clicks on a
         ' non-empty grid do nothing here.
         If DataGridView1.RowCount = 0 Then

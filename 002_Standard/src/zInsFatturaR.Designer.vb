@@ -134,96 +134,96 @@ Partial Class zInsFatturaR
         Me.TextBox25.Name = "TextBox25"
         Me.TextBox25.Size = New System.Drawing.Size(144, 20)
         Me.TextBox25.TabIndex = 594
+        Me.TextBox25.Visible = False
         Me.Label34.AutoSize = True
         Me.Label34.Location = New System.Drawing.Point(551, 341)
         Me.Label34.Name = "Label34"
         Me.Label34.Size = New System.Drawing.Size(38, 13)
         Me.Label34.TabIndex = 593
         Me.Label34.Text = "Porto :"
-        Me.DateTimePicker1.Location = New System.Drawing.Point(362, 363)
+        Me.Label34.Visible = False
+        Me.DateTimePicker1.Location = New System.Drawing.Point(228, 8)
         Me.DateTimePicker1.Name = "DateTimePicker1"
-        Me.DateTimePicker1.Size = New System.Drawing.Size(190, 20)
+        Me.DateTimePicker1.Size = New System.Drawing.Size(200, 20)
         Me.DateTimePicker1.TabIndex = 592
-        Me.TextBox24.Location = New System.Drawing.Point(362, 390)
+        Me.TextBox24.Location = New System.Drawing.Point(557, 8)
         Me.TextBox24.MaxLength = 50
         Me.TextBox24.Name = "TextBox24"
-        Me.TextBox24.Size = New System.Drawing.Size(374, 20)
+        Me.TextBox24.Size = New System.Drawing.Size(90, 20)
         Me.TextBox24.TabIndex = 591
         Me.Label31.AutoSize = True
-        Me.Label31.Location = New System.Drawing.Point(282, 393)
+        Me.Label31.Location = New System.Drawing.Point(445, 11)
         Me.Label31.Name = "Label31"
-        Me.Label31.Size = New System.Drawing.Size(74, 13)
+        Me.Label31.Size = New System.Drawing.Size(110, 13)
         Me.Label31.TabIndex = 590
-        Me.Label31.Text = "Destinazione :"
+        Me.Label31.Text = "N° fattura fornitore :"
         Me.Label32.AutoSize = True
         Me.Label32.Location = New System.Drawing.Point(271, 367)
         Me.Label32.Name = "Label32"
         Me.Label32.Size = New System.Drawing.Size(85, 13)
         Me.Label32.TabIndex = 589
         Me.Label32.Text = "Inizio Trasporto :"
+        Me.Label32.Visible = False
         Me.TextBox26.Location = New System.Drawing.Point(362, 337)
         Me.TextBox26.Name = "TextBox26"
         Me.TextBox26.Size = New System.Drawing.Size(132, 20)
         Me.TextBox26.TabIndex = 588
+        Me.TextBox26.Visible = False
         Me.Label33.AutoSize = True
         Me.Label33.Location = New System.Drawing.Point(309, 341)
         Me.Label33.Name = "Label33"
         Me.Label33.Size = New System.Drawing.Size(47, 13)
         Me.Label33.TabIndex = 587
         Me.Label33.Text = "Vettore :"
-        Me.TextBox17.Location = New System.Drawing.Point(819, 583)
+        Me.Label33.Visible = False
+        Me.TextBox17.Location = New System.Drawing.Point(363, 404)
         Me.TextBox17.Name = "TextBox17"
         Me.TextBox17.Size = New System.Drawing.Size(71, 20)
         Me.TextBox17.TabIndex = 542
-        Me.TextBox17.Visible = False
         Me.Label21.AutoSize = True
-        Me.Label21.Location = New System.Drawing.Point(727, 586)
+        Me.Label21.Location = New System.Drawing.Point(271, 407)
         Me.Label21.Name = "Label21"
         Me.Label21.Size = New System.Drawing.Size(89, 13)
         Me.Label21.TabIndex = 541
         Me.Label21.Text = "Spese di imballo :"
-        Me.Label21.Visible = False
-        Me.TextBox16.Location = New System.Drawing.Point(819, 557)
+        Me.TextBox16.Location = New System.Drawing.Point(363, 378)
         Me.TextBox16.Name = "TextBox16"
         Me.TextBox16.Size = New System.Drawing.Size(71, 20)
         Me.TextBox16.TabIndex = 540
-        Me.TextBox16.Visible = False
         Me.Label20.AutoSize = True
-        Me.Label20.Location = New System.Drawing.Point(723, 560)
+        Me.Label20.Location = New System.Drawing.Point(267, 381)
         Me.Label20.Name = "Label20"
         Me.Label20.Size = New System.Drawing.Size(93, 13)
         Me.Label20.TabIndex = 539
         Me.Label20.Text = "Spese di incasso :"
-        Me.Label20.Visible = False
-        Me.TextBox15.Location = New System.Drawing.Point(819, 531)
+        Me.TextBox15.Location = New System.Drawing.Point(363, 352)
         Me.TextBox15.Name = "TextBox15"
         Me.TextBox15.Size = New System.Drawing.Size(71, 20)
         Me.TextBox15.TabIndex = 538
-        Me.TextBox15.Visible = False
         Me.Label19.AutoSize = True
-        Me.Label19.Location = New System.Drawing.Point(718, 534)
+        Me.Label19.Location = New System.Drawing.Point(262, 355)
         Me.Label19.Name = "Label19"
         Me.Label19.Size = New System.Drawing.Size(98, 13)
         Me.Label19.TabIndex = 537
         Me.Label19.Text = "Spese di trasporto :"
-        Me.Label19.Visible = False
         Me.Button9.Location = New System.Drawing.Point(675, 502)
         Me.Button9.Name = "Button9"
         Me.Button9.Size = New System.Drawing.Size(71, 23)
         Me.Button9.TabIndex = 586
         Me.Button9.Text = "Calcola %"
         Me.Button9.UseVisualStyleBackColor = True
-        Me.Button9.Visible = False
         Me.Label30.AutoSize = True
         Me.Label30.Location = New System.Drawing.Point(268, 420)
         Me.Label30.Name = "Label30"
         Me.Label30.Size = New System.Drawing.Size(88, 13)
         Me.Label30.TabIndex = 585
         Me.Label30.Text = "Motivo del Fattura :"
+        Me.Label30.Visible = False
         Me.TextBox23.Location = New System.Drawing.Point(362, 417)
         Me.TextBox23.Name = "TextBox23"
         Me.TextBox23.Size = New System.Drawing.Size(374, 20)
         Me.TextBox23.TabIndex = 584
+        Me.TextBox23.Visible = False
         Me.Button3.BackColor = System.Drawing.Color.Lime
         Me.Button3.Enabled = False
         Me.Button3.ImageAlign = System.Drawing.ContentAlignment.MiddleRight
@@ -247,6 +247,7 @@ Partial Class zInsFatturaR
         Me.Button2.Size = New System.Drawing.Size(75, 26)
         Me.Button2.TabIndex = 581
         Me.Button2.Text = "IMMEDIATA"
+        Me.Button2.Visible = False
         Me.Button2.UseVisualStyleBackColor = True
         Me.Label18.AutoSize = True
         Me.Label18.Location = New System.Drawing.Point(133, 520)
@@ -331,7 +332,6 @@ Partial Class zInsFatturaR
         Me.ComboBox3.Name = "ComboBox3"
         Me.ComboBox3.Size = New System.Drawing.Size(58, 21)
         Me.ComboBox3.TabIndex = 563
-        Me.ComboBox3.Visible = False
         Me.Label16.AutoSize = True
         Me.Label16.BackColor = System.Drawing.SystemColors.ControlDark
         Me.Label16.Location = New System.Drawing.Point(690, 453)
@@ -339,12 +339,10 @@ Partial Class zInsFatturaR
         Me.Label16.Size = New System.Drawing.Size(56, 13)
         Me.Label16.TabIndex = 571
         Me.Label16.Text = "Sconto : €"
-        Me.Label16.Visible = False
         Me.TextBox14.Location = New System.Drawing.Point(675, 471)
         Me.TextBox14.Name = "TextBox14"
         Me.TextBox14.Size = New System.Drawing.Size(71, 20)
         Me.TextBox14.TabIndex = 564
-        Me.TextBox14.Visible = False
         Me.Label15.AutoSize = True
         Me.Label15.BackColor = System.Drawing.SystemColors.ControlDark
         Me.Label15.Location = New System.Drawing.Point(595, 453)
@@ -352,7 +350,6 @@ Partial Class zInsFatturaR
         Me.Label15.Size = New System.Drawing.Size(74, 13)
         Me.Label15.TabIndex = 570
         Me.Label15.Text = "Aliquota IVA : "
-        Me.Label15.Visible = False
         Me.Label14.AutoSize = True
         Me.Label14.BackColor = System.Drawing.SystemColors.ControlDark
         Me.Label14.Location = New System.Drawing.Point(512, 453)
@@ -408,7 +405,6 @@ Partial Class zInsFatturaR
         Me.Label25.Size = New System.Drawing.Size(24, 20)
         Me.Label25.TabIndex = 573
         Me.Label25.Text = "%"
-        Me.Label25.Visible = False
         Me.PictureBox2.BackColor = System.Drawing.SystemColors.ControlDark
         Me.PictureBox2.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
         Me.PictureBox2.Location = New System.Drawing.Point(8, 443)
@@ -567,18 +563,16 @@ Partial Class zInsFatturaR
         Me.Column12.ReadOnly = True
         Me.Column12.Width = 60
         Me.Label24.AutoSize = True
-        Me.Label24.Location = New System.Drawing.Point(500, 342)
+        Me.Label24.Location = New System.Drawing.Point(467, 350)
         Me.Label24.Name = "Label24"
         Me.Label24.Size = New System.Drawing.Size(102, 13)
         Me.Label24.TabIndex = 531
         Me.Label24.Text = "Tipo di Pagamento :"
-        Me.Label24.Visible = False
         Me.ComboBox4.FormattingEnabled = True
-        Me.ComboBox4.Location = New System.Drawing.Point(500, 363)
+        Me.ComboBox4.Location = New System.Drawing.Point(467, 366)
         Me.ComboBox4.Name = "ComboBox4"
         Me.ComboBox4.Size = New System.Drawing.Size(169, 21)
         Me.ComboBox4.TabIndex = 530
-        Me.ComboBox4.Visible = False
         Me.Button8.BackColor = System.Drawing.SystemColors.ControlDark
         Me.Button8.Location = New System.Drawing.Point(862, 8)
         Me.Button8.Name = "Button8"
@@ -594,6 +588,7 @@ Partial Class zInsFatturaR
         Me.Button7.Size = New System.Drawing.Size(158, 25)
         Me.Button7.TabIndex = 528
         Me.Button7.Text = "ANTEPRIMA FATTURA"
+        Me.Button7.Visible = False
         Me.Button7.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         Me.Button7.UseVisualStyleBackColor = False
         Me.TextBox9.Location = New System.Drawing.Point(101, 298)
@@ -673,7 +668,7 @@ Partial Class zInsFatturaR
         Me.Label3.Name = "Label3"
         Me.Label3.Size = New System.Drawing.Size(127, 13)
         Me.Label3.TabIndex = 513
-        Me.Label3.Text = "Destinatario Selezionato :"
+        Me.Label3.Text = "Fornitore Selezionato :"
         Me.ComboBox1.FormattingEnabled = True
         Me.ComboBox1.Location = New System.Drawing.Point(8, 52)
         Me.ComboBox1.Name = "ComboBox1"
@@ -685,24 +680,25 @@ Partial Class zInsFatturaR
         Me.TextBox2.ReadOnly = True
         Me.TextBox2.Size = New System.Drawing.Size(109, 13)
         Me.TextBox2.TabIndex = 557
+        Me.TextBox2.Visible = False
         Me.Label2.AutoSize = True
-        Me.Label2.Location = New System.Drawing.Point(185, 8)
+        Me.Label2.Location = New System.Drawing.Point(185, 11)
         Me.Label2.Name = "Label2"
-        Me.Label2.Size = New System.Drawing.Size(75, 13)
+        Me.Label2.Size = New System.Drawing.Size(40, 13)
         Me.Label2.TabIndex = 512
-        Me.Label2.Text = "Data Fattura : "
+        Me.Label2.Text = "Data :"
         Me.TextBox1.BorderStyle = System.Windows.Forms.BorderStyle.None
-        Me.TextBox1.Location = New System.Drawing.Point(100, 8)
+        Me.TextBox1.Location = New System.Drawing.Point(110, 8)
         Me.TextBox1.Name = "TextBox1"
         Me.TextBox1.ReadOnly = True
-        Me.TextBox1.Size = New System.Drawing.Size(54, 13)
+        Me.TextBox1.Size = New System.Drawing.Size(54, 20)
         Me.TextBox1.TabIndex = 556
         Me.Label1.AutoSize = True
-        Me.Label1.Location = New System.Drawing.Point(15, 8)
+        Me.Label1.Location = New System.Drawing.Point(8, 11)
         Me.Label1.Name = "Label1"
-        Me.Label1.Size = New System.Drawing.Size(79, 13)
+        Me.Label1.Size = New System.Drawing.Size(100, 13)
         Me.Label1.TabIndex = 511
-        Me.Label1.Text = "Numero Fattura : "
+        Me.Label1.Text = "N° registrazione :"
         Me.PictureBox1.BackColor = System.Drawing.SystemColors.ControlDarkDark
         Me.PictureBox1.Location = New System.Drawing.Point(8, 79)
         Me.PictureBox1.Name = "PictureBox1"
@@ -773,6 +769,7 @@ Partial Class zInsFatturaR
         Me.ComboBox7.Name = "ComboBox7"
         Me.ComboBox7.Size = New System.Drawing.Size(140, 21)
         Me.ComboBox7.TabIndex = 900
+        Me.ComboBox7.Visible = False
         '
         'PictureBox4
         '
@@ -780,6 +777,7 @@ Partial Class zInsFatturaR
         Me.PictureBox4.Name = "PictureBox4"
         Me.PictureBox4.Size = New System.Drawing.Size(32, 32)
         Me.PictureBox4.TabIndex = 901
+        Me.PictureBox4.Visible = False
         Me.PictureBox4.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         '
         'PictureBox5
@@ -788,6 +786,7 @@ Partial Class zInsFatturaR
         Me.PictureBox5.Name = "PictureBox5"
         Me.PictureBox5.Size = New System.Drawing.Size(32, 32)
         Me.PictureBox5.TabIndex = 902
+        Me.PictureBox5.Visible = False
         Me.PictureBox5.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         '
         'PictureBox6
@@ -796,6 +795,7 @@ Partial Class zInsFatturaR
         Me.PictureBox6.Name = "PictureBox6"
         Me.PictureBox6.Size = New System.Drawing.Size(32, 32)
         Me.PictureBox6.TabIndex = 903
+        Me.PictureBox6.Visible = False
         Me.PictureBox6.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         '
         'Column16
@@ -895,6 +895,7 @@ Partial Class zInsFatturaR
         Me.Controls.Add(Me.Label1)
         Me.Controls.Add(Me.PictureBox1)
         Me.Controls.Add(Me.DataGridView1)
+        Me.ClientSize = New System.Drawing.Size(990, 600)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.Fixed3D
         Me.Name = "zInsFatturaR"
         Me.StartPosition = System.Windows.Forms.FormStartPosition.Manual
