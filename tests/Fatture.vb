@@ -292,19 +292,28 @@ Public Class Fatture
         Assert.GreaterOrEqual(Pdf(cartella, 1), 1, "PDF")
     End Sub
 
-    ' Registra Fattura Ricevuta (MariaDB): the second supplier picked, two rows, the supplier's own number and
-    ' the payment given, then EMETTI FATTURA: header, supplier, rows and rates written under register number 1
+    ' Registra Fattura Ricevuta: the second supplier picked, two rows, the supplier's own number and the
+    ' payment given, then EMETTI FATTURA: header, supplier, rows and rates written under register number 1
     ' of the year, and the next number offered.
     <Test>
+    Public Sub InsFatturaRRegistraUnaFatturaConDueRighe()
+        RegistraFatturaRicevuta(False)
+    End Sub
+
+    <Test>
     Public Sub zInsFatturaRRegistraUnaFatturaConDueRighe()
+        RegistraFatturaRicevuta(True)
+    End Sub
+
+    Private Sub RegistraFatturaRicevuta(ByVal remoto As Boolean)
         Dim messaggi As New List(Of String)
         Dim principale As Standard.Principale = Accedi(messaggi)
         Try
-            PassaAMySql(principale)
-            Scrivi(True, DatiSocietari & DueFornitori & Tabelle)
+            If remoto Then PassaAMySql(principale)
+            Scrivi(remoto, DatiSocietari & DueFornitori & Tabelle)
             messaggi.Clear()
             Premi(principale, "ToolStripMenuItem12")
-            Dim form As Form = Modulo("zInsFatturaR")
+            Dim form As Form = Modulo(If(remoto, "zInsFatturaR", "InsFatturaR"))
             Attendi(Function() form.Visible)
             Assert.AreEqual("1", Casella(form, "TextBox1").Text)
             Scegli(form, "ComboBox1", "Montature Spa")
@@ -321,12 +330,12 @@ Public Class Fatture
         End Try
         Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
         Dim oggi As Date = Date.Today
-        Dim fattura As String = Leggi(True, "SELECT ID FROM FattureR")
-        Assert.AreEqual("1|F-88|" & oggi.Day & "|" & oggi.Month & "|" & oggi.Year & "|Bonifico|", Leggi(True, "SELECT Numero,NumeroRBis,Giorno,Mese,Anno,Pagamento,Numerazione FROM FattureR"))
-        Assert.AreEqual(fattura & "|Montature Spa|02222222222", Leggi(True, "SELECT Fattura,RagSociale,Piva FROM ClienteFatturaR"))
-        Assert.AreEqual(fattura & "|Ottica Prova", Leggi(True, "SELECT Fattura,Nome FROM IntestazioneFatturaR"))
-        Assert.AreEqual("0|4|10|22", Leggi(True, "SELECT IVA1,IVA2,IVA3,IVA4 FROM IvaFattureR WHERE IDFattura=" & fattura))
-        Assert.AreEqual("Montatura|pz|2|50|0.22" & vbLf & "Astuccio|pz|1|10|0.22", Leggi(True, "SELECT Descrizione,Un,Quantità,PrezzoUni,AliquotaIVA FROM ContenutoFatturaR WHERE Fattura=" & fattura & " ORDER BY ID"))
+        Dim fattura As String = Leggi(remoto, "SELECT ID FROM FattureR")
+        Assert.AreEqual("1|F-88|" & oggi.Day & "|" & oggi.Month & "|" & oggi.Year & "|Bonifico|", Leggi(remoto, "SELECT Numero,NumeroRBis,Giorno,Mese,Anno,Pagamento,Numerazione FROM FattureR"))
+        Assert.AreEqual(fattura & "|Montature Spa|02222222222", Leggi(remoto, "SELECT Fattura,RagSociale,Piva FROM ClienteFatturaR"))
+        Assert.AreEqual(fattura & "|Ottica Prova", Leggi(remoto, "SELECT Fattura,Nome FROM IntestazioneFatturaR"))
+        Assert.AreEqual("0|4|10|22", Leggi(remoto, "SELECT IVA1,IVA2,IVA3,IVA4 FROM IvaFattureR WHERE IDFattura=" & fattura))
+        Assert.AreEqual("Montatura|pz|2|50|0.22" & vbLf & "Astuccio|pz|1|10|0.22", Leggi(remoto, "SELECT Descrizione,Un,Quantità,PrezzoUni,AliquotaIVA FROM ContenutoFatturaR WHERE Fattura=" & fattura & " ORDER BY ID"))
     End Sub
 
     ' Modifica Fattura Ricevuta: received invoice 1 of March 2025 picked, a row added, the payment changed,

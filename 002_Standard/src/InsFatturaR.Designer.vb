@@ -23,21 +23,96 @@ Partial Class InsFatturaR
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Me.Button10 = New System.Windows.Forms.Button
+        Me.TextBox25 = New System.Windows.Forms.TextBox
+        Me.Label34 = New System.Windows.Forms.Label
+        Me.DateTimePicker1 = New System.Windows.Forms.DateTimePicker
+        Me.TextBox24 = New System.Windows.Forms.TextBox
+        Me.Label31 = New System.Windows.Forms.Label
+        Me.Label32 = New System.Windows.Forms.Label
+        Me.TextBox26 = New System.Windows.Forms.TextBox
+        Me.Label33 = New System.Windows.Forms.Label
+        Me.TextBox17 = New System.Windows.Forms.TextBox
+        Me.Label21 = New System.Windows.Forms.Label
+        Me.TextBox16 = New System.Windows.Forms.TextBox
+        Me.Label20 = New System.Windows.Forms.Label
+        Me.TextBox15 = New System.Windows.Forms.TextBox
+        Me.Label19 = New System.Windows.Forms.Label
+        Me.Button9 = New System.Windows.Forms.Button
+        Me.Label30 = New System.Windows.Forms.Label
+        Me.TextBox23 = New System.Windows.Forms.TextBox
+        Me.Button3 = New System.Windows.Forms.Button
+        Me.Button4 = New System.Windows.Forms.Button
+        Me.Button2 = New System.Windows.Forms.Button
+        Me.Label18 = New System.Windows.Forms.Label
+        Me.TextBox13 = New System.Windows.Forms.TextBox
+        Me.Label17 = New System.Windows.Forms.Label
+        Me.ComboBox6 = New System.Windows.Forms.ComboBox
+        Me.ComboBox5 = New System.Windows.Forms.ComboBox
+        Me.Label6 = New System.Windows.Forms.Label
         Me.DataGridView3 = New System.Windows.Forms.DataGridView
         Me.Column13 = New System.Windows.Forms.DataGridViewTextBoxColumn
         Me.Column14 = New System.Windows.Forms.DataGridViewTextBoxColumn
         Me.Button6 = New System.Windows.Forms.Button
         Me.Button5 = New System.Windows.Forms.Button
         Me.ComboBox3 = New System.Windows.Forms.ComboBox
+        Me.Label16 = New System.Windows.Forms.Label
         Me.TextBox14 = New System.Windows.Forms.TextBox
+        Me.Label15 = New System.Windows.Forms.Label
+        Me.Label14 = New System.Windows.Forms.Label
         Me.TextBox12 = New System.Windows.Forms.TextBox
+        Me.Label13 = New System.Windows.Forms.Label
+        Me.TextBox11 = New System.Windows.Forms.TextBox
+        Me.Label12 = New System.Windows.Forms.Label
         Me.TextBox10 = New System.Windows.Forms.TextBox
+        Me.ComboBox2 = New System.Windows.Forms.ComboBox
+        Me.Label11 = New System.Windows.Forms.Label
+        Me.Label25 = New System.Windows.Forms.Label
+        Me.PictureBox2 = New System.Windows.Forms.PictureBox
+        Me.Label28 = New System.Windows.Forms.Label
+        Me.RadioButton2 = New System.Windows.Forms.RadioButton
+        Me.RadioButton1 = New System.Windows.Forms.RadioButton
+        Me.TextBox22 = New System.Windows.Forms.TextBox
+        Me.Label29 = New System.Windows.Forms.Label
+        Me.PictureBox3 = New System.Windows.Forms.PictureBox
+        Me.TextBox21 = New System.Windows.Forms.TextBox
+        Me.Label27 = New System.Windows.Forms.Label
+        Me.Label23 = New System.Windows.Forms.Label
+        Me.TextBox19 = New System.Windows.Forms.TextBox
+        Me.TextBox20 = New System.Windows.Forms.TextBox
+        Me.Label26 = New System.Windows.Forms.Label
+        Me.Label22 = New System.Windows.Forms.Label
+        Me.TextBox18 = New System.Windows.Forms.TextBox
+        Me.Button1 = New System.Windows.Forms.Button
+        Me.CheckBox1 = New System.Windows.Forms.CheckBox
+        Me.TextBox6 = New System.Windows.Forms.TextBox
         Me.DataGridView2 = New System.Windows.Forms.DataGridView
         Me.Column9 = New System.Windows.Forms.DataGridViewTextBoxColumn
         Me.Column10 = New System.Windows.Forms.DataGridViewTextBoxColumn
         Me.Column11 = New System.Windows.Forms.DataGridViewTextBoxColumn
         Me.Column12 = New System.Windows.Forms.DataGridViewTextBoxColumn
+        Me.Label24 = New System.Windows.Forms.Label
         Me.ComboBox4 = New System.Windows.Forms.ComboBox
+        Me.Button8 = New System.Windows.Forms.Button
+        Me.Button7 = New System.Windows.Forms.Button
+        Me.TextBox9 = New System.Windows.Forms.TextBox
+        Me.Label8 = New System.Windows.Forms.Label
+        Me.TextBox7 = New System.Windows.Forms.TextBox
+        Me.Label7 = New System.Windows.Forms.Label
+        Me.TextBox5 = New System.Windows.Forms.TextBox
+        Me.Label5 = New System.Windows.Forms.Label
+        Me.TextBox4 = New System.Windows.Forms.TextBox
+        Me.Label4 = New System.Windows.Forms.Label
+        Me.TextBox3 = New System.Windows.Forms.TextBox
+        Me.Label9 = New System.Windows.Forms.Label
+        Me.TextBox8 = New System.Windows.Forms.TextBox
+        Me.Label10 = New System.Windows.Forms.Label
+        Me.Label3 = New System.Windows.Forms.Label
+        Me.ComboBox1 = New System.Windows.Forms.ComboBox
+        Me.TextBox2 = New System.Windows.Forms.TextBox
+        Me.Label2 = New System.Windows.Forms.Label
+        Me.TextBox1 = New System.Windows.Forms.TextBox
+        Me.Label1 = New System.Windows.Forms.Label
+        Me.PictureBox1 = New System.Windows.Forms.PictureBox
         Me.DataGridView1 = New System.Windows.Forms.DataGridView
         Me.Column1 = New System.Windows.Forms.DataGridViewTextBoxColumn
         Me.Column2 = New System.Windows.Forms.DataGridViewTextBoxColumn
@@ -48,8 +123,20 @@ Partial Class InsFatturaR
         Me.Column6 = New System.Windows.Forms.DataGridViewTextBoxColumn
         Me.Column7 = New System.Windows.Forms.DataGridViewTextBoxColumn
         Me.Column8 = New System.Windows.Forms.DataGridViewTextBoxColumn
+        Me.PrintPreviewDialog1 = New System.Windows.Forms.PrintPreviewDialog
+        Me.PrintDocument1 = New System.Drawing.Printing.PrintDocument
+        Me.PrintDialog1 = New System.Windows.Forms.PrintDialog
+        Me.Column16 = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.ComboBox7 = New System.Windows.Forms.ComboBox()
+        Me.PictureBox4 = New System.Windows.Forms.PictureBox()
+        Me.PictureBox5 = New System.Windows.Forms.PictureBox()
+        Me.PictureBox6 = New System.Windows.Forms.PictureBox()
+        Me.PrintDocument2 = New System.Drawing.Printing.PrintDocument()
         CType(Me.DataGridView3, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.PictureBox2, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.PictureBox3, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.DataGridView2, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.PictureBox1, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.DataGridView1, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.Button10.BackColor = System.Drawing.Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer))
         Me.Button10.Location = New System.Drawing.Point(752, 450)
@@ -59,6 +146,164 @@ Partial Class InsFatturaR
         Me.Button10.Text = "Modifica riga"
         Me.Button10.UseVisualStyleBackColor = False
         Me.Button10.Visible = False
+        Me.TextBox25.Location = New System.Drawing.Point(592, 337)
+        Me.TextBox25.Name = "TextBox25"
+        Me.TextBox25.Size = New System.Drawing.Size(144, 20)
+        Me.TextBox25.TabIndex = 594
+        Me.TextBox25.Visible = False
+        Me.Label34.AutoSize = True
+        Me.Label34.Location = New System.Drawing.Point(551, 341)
+        Me.Label34.Name = "Label34"
+        Me.Label34.Size = New System.Drawing.Size(38, 13)
+        Me.Label34.TabIndex = 593
+        Me.Label34.Text = "Porto :"
+        Me.Label34.Visible = False
+        Me.DateTimePicker1.Location = New System.Drawing.Point(228, 8)
+        Me.DateTimePicker1.Name = "DateTimePicker1"
+        Me.DateTimePicker1.Size = New System.Drawing.Size(200, 20)
+        Me.DateTimePicker1.TabIndex = 592
+        Me.TextBox24.Location = New System.Drawing.Point(557, 8)
+        Me.TextBox24.MaxLength = 50
+        Me.TextBox24.Name = "TextBox24"
+        Me.TextBox24.Size = New System.Drawing.Size(90, 20)
+        Me.TextBox24.TabIndex = 591
+        Me.Label31.AutoSize = True
+        Me.Label31.Location = New System.Drawing.Point(445, 11)
+        Me.Label31.Name = "Label31"
+        Me.Label31.Size = New System.Drawing.Size(110, 13)
+        Me.Label31.TabIndex = 590
+        Me.Label31.Text = "N° fattura fornitore :"
+        Me.Label32.AutoSize = True
+        Me.Label32.Location = New System.Drawing.Point(271, 367)
+        Me.Label32.Name = "Label32"
+        Me.Label32.Size = New System.Drawing.Size(85, 13)
+        Me.Label32.TabIndex = 589
+        Me.Label32.Text = "Inizio Trasporto :"
+        Me.Label32.Visible = False
+        Me.TextBox26.Location = New System.Drawing.Point(362, 337)
+        Me.TextBox26.Name = "TextBox26"
+        Me.TextBox26.Size = New System.Drawing.Size(132, 20)
+        Me.TextBox26.TabIndex = 588
+        Me.TextBox26.Visible = False
+        Me.Label33.AutoSize = True
+        Me.Label33.Location = New System.Drawing.Point(309, 341)
+        Me.Label33.Name = "Label33"
+        Me.Label33.Size = New System.Drawing.Size(47, 13)
+        Me.Label33.TabIndex = 587
+        Me.Label33.Text = "Vettore :"
+        Me.Label33.Visible = False
+        Me.TextBox17.Location = New System.Drawing.Point(363, 404)
+        Me.TextBox17.Name = "TextBox17"
+        Me.TextBox17.Size = New System.Drawing.Size(71, 20)
+        Me.TextBox17.TabIndex = 542
+        Me.Label21.AutoSize = True
+        Me.Label21.Location = New System.Drawing.Point(271, 407)
+        Me.Label21.Name = "Label21"
+        Me.Label21.Size = New System.Drawing.Size(89, 13)
+        Me.Label21.TabIndex = 541
+        Me.Label21.Text = "Spese di imballo :"
+        Me.TextBox16.Location = New System.Drawing.Point(363, 378)
+        Me.TextBox16.Name = "TextBox16"
+        Me.TextBox16.Size = New System.Drawing.Size(71, 20)
+        Me.TextBox16.TabIndex = 540
+        Me.Label20.AutoSize = True
+        Me.Label20.Location = New System.Drawing.Point(267, 381)
+        Me.Label20.Name = "Label20"
+        Me.Label20.Size = New System.Drawing.Size(93, 13)
+        Me.Label20.TabIndex = 539
+        Me.Label20.Text = "Spese di incasso :"
+        Me.TextBox15.Location = New System.Drawing.Point(363, 352)
+        Me.TextBox15.Name = "TextBox15"
+        Me.TextBox15.Size = New System.Drawing.Size(71, 20)
+        Me.TextBox15.TabIndex = 538
+        Me.Label19.AutoSize = True
+        Me.Label19.Location = New System.Drawing.Point(262, 355)
+        Me.Label19.Name = "Label19"
+        Me.Label19.Size = New System.Drawing.Size(98, 13)
+        Me.Label19.TabIndex = 537
+        Me.Label19.Text = "Spese di trasporto :"
+        Me.Button9.Location = New System.Drawing.Point(675, 502)
+        Me.Button9.Name = "Button9"
+        Me.Button9.Size = New System.Drawing.Size(71, 23)
+        Me.Button9.TabIndex = 586
+        Me.Button9.Text = "Calcola %"
+        Me.Button9.UseVisualStyleBackColor = True
+        Me.Label30.AutoSize = True
+        Me.Label30.Location = New System.Drawing.Point(268, 420)
+        Me.Label30.Name = "Label30"
+        Me.Label30.Size = New System.Drawing.Size(88, 13)
+        Me.Label30.TabIndex = 585
+        Me.Label30.Text = "Motivo del Fattura :"
+        Me.Label30.Visible = False
+        Me.TextBox23.Location = New System.Drawing.Point(362, 417)
+        Me.TextBox23.Name = "TextBox23"
+        Me.TextBox23.Size = New System.Drawing.Size(374, 20)
+        Me.TextBox23.TabIndex = 584
+        Me.TextBox23.Visible = False
+        Me.Button3.BackColor = System.Drawing.Color.Lime
+        Me.Button3.Enabled = False
+        Me.Button3.ImageAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.Button3.Location = New System.Drawing.Point(8, 338)
+        Me.Button3.Name = "Button3"
+        Me.Button3.Size = New System.Drawing.Size(141, 23)
+        Me.Button3.TabIndex = 583
+        Me.Button3.Text = "Modifica Dati Fornitore"
+        Me.Button3.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.Button3.UseVisualStyleBackColor = False
+        Me.Button4.Enabled = False
+        Me.Button4.Location = New System.Drawing.Point(515, 502)
+        Me.Button4.Name = "Button4"
+        Me.Button4.Size = New System.Drawing.Size(71, 23)
+        Me.Button4.TabIndex = 582
+        Me.Button4.Text = "Ricava iva"
+        Me.Button4.UseVisualStyleBackColor = True
+        Me.Button4.Visible = False
+        Me.Button2.Location = New System.Drawing.Point(896, 531)
+        Me.Button2.Name = "Button2"
+        Me.Button2.Size = New System.Drawing.Size(75, 26)
+        Me.Button2.TabIndex = 581
+        Me.Button2.Text = "IMMEDIATA"
+        Me.Button2.Visible = False
+        Me.Button2.UseVisualStyleBackColor = True
+        Me.Label18.AutoSize = True
+        Me.Label18.Location = New System.Drawing.Point(133, 520)
+        Me.Label18.Name = "Label18"
+        Me.Label18.Size = New System.Drawing.Size(53, 13)
+        Me.Label18.TabIndex = 580
+        Me.Label18.Text = "Testo Art."
+        Me.Label18.Visible = False
+        Me.TextBox13.Location = New System.Drawing.Point(132, 536)
+        Me.TextBox13.Multiline = True
+        Me.TextBox13.Name = "TextBox13"
+        Me.TextBox13.Size = New System.Drawing.Size(706, 56)
+        Me.TextBox13.TabIndex = 579
+        Me.TextBox13.Visible = False
+        Me.Label17.AutoSize = True
+        Me.Label17.Location = New System.Drawing.Point(13, 520)
+        Me.Label17.Name = "Label17"
+        Me.Label17.Size = New System.Drawing.Size(96, 13)
+        Me.Label17.TabIndex = 578
+        Me.Label17.Text = "Articolo Iva Esente"
+        Me.Label17.Visible = False
+        Me.ComboBox6.FormattingEnabled = True
+        Me.ComboBox6.Location = New System.Drawing.Point(15, 536)
+        Me.ComboBox6.Name = "ComboBox6"
+        Me.ComboBox6.Size = New System.Drawing.Size(108, 21)
+        Me.ComboBox6.TabIndex = 577
+        Me.ComboBox6.Visible = False
+        Me.ComboBox5.FormattingEnabled = True
+        Me.ComboBox5.Location = New System.Drawing.Point(129, 471)
+        Me.ComboBox5.MaxLength = 12
+        Me.ComboBox5.Name = "ComboBox5"
+        Me.ComboBox5.Size = New System.Drawing.Size(88, 21)
+        Me.ComboBox5.TabIndex = 560
+        Me.Label6.AutoSize = True
+        Me.Label6.BackColor = System.Drawing.SystemColors.ControlDark
+        Me.Label6.Location = New System.Drawing.Point(129, 454)
+        Me.Label6.Name = "Label6"
+        Me.Label6.Size = New System.Drawing.Size(56, 13)
+        Me.Label6.TabIndex = 576
+        Me.Label6.Text = "CODICE : "
         Me.DataGridView3.AllowUserToAddRows = False
         Me.DataGridView3.AllowUserToDeleteRows = False
         Me.DataGridView3.AllowUserToResizeColumns = False
@@ -103,21 +348,205 @@ Partial Class InsFatturaR
         Me.ComboBox3.Name = "ComboBox3"
         Me.ComboBox3.Size = New System.Drawing.Size(58, 21)
         Me.ComboBox3.TabIndex = 563
-        Me.ComboBox3.Visible = False
+        Me.Label16.AutoSize = True
+        Me.Label16.BackColor = System.Drawing.SystemColors.ControlDark
+        Me.Label16.Location = New System.Drawing.Point(690, 453)
+        Me.Label16.Name = "Label16"
+        Me.Label16.Size = New System.Drawing.Size(56, 13)
+        Me.Label16.TabIndex = 571
+        Me.Label16.Text = "Sconto : €"
         Me.TextBox14.Location = New System.Drawing.Point(675, 471)
         Me.TextBox14.Name = "TextBox14"
         Me.TextBox14.Size = New System.Drawing.Size(71, 20)
         Me.TextBox14.TabIndex = 564
-        Me.TextBox14.Visible = False
+        Me.Label15.AutoSize = True
+        Me.Label15.BackColor = System.Drawing.SystemColors.ControlDark
+        Me.Label15.Location = New System.Drawing.Point(595, 453)
+        Me.Label15.Name = "Label15"
+        Me.Label15.Size = New System.Drawing.Size(74, 13)
+        Me.Label15.TabIndex = 570
+        Me.Label15.Text = "Aliquota IVA : "
+        Me.Label14.AutoSize = True
+        Me.Label14.BackColor = System.Drawing.SystemColors.ControlDark
+        Me.Label14.Location = New System.Drawing.Point(512, 453)
+        Me.Label14.Name = "Label14"
+        Me.Label14.Size = New System.Drawing.Size(77, 13)
+        Me.Label14.TabIndex = 569
+        Me.Label14.Text = "Prezzo Un. : € "
         Me.TextBox12.Location = New System.Drawing.Point(515, 470)
         Me.TextBox12.Name = "TextBox12"
         Me.TextBox12.Size = New System.Drawing.Size(71, 20)
         Me.TextBox12.TabIndex = 562
+        Me.Label13.AutoSize = True
+        Me.Label13.BackColor = System.Drawing.SystemColors.ControlDark
+        Me.Label13.Location = New System.Drawing.Point(220, 453)
+        Me.Label13.Name = "Label13"
+        Me.Label13.Size = New System.Drawing.Size(71, 13)
+        Me.Label13.TabIndex = 568
+        Me.Label13.Text = "Descrizione : "
+        Me.TextBox11.Location = New System.Drawing.Point(223, 470)
+        Me.TextBox11.MaxLength = 36
+        Me.TextBox11.Name = "TextBox11"
+        Me.TextBox11.Size = New System.Drawing.Size(286, 20)
+        Me.TextBox11.TabIndex = 561
+        Me.Label12.AutoSize = True
+        Me.Label12.BackColor = System.Drawing.SystemColors.ControlDark
+        Me.Label12.Location = New System.Drawing.Point(67, 454)
+        Me.Label12.Name = "Label12"
+        Me.Label12.Size = New System.Drawing.Size(56, 13)
+        Me.Label12.TabIndex = 567
+        Me.Label12.Text = "Quantità : "
         Me.TextBox10.Location = New System.Drawing.Point(64, 471)
         Me.TextBox10.MaxLength = 5
         Me.TextBox10.Name = "TextBox10"
         Me.TextBox10.Size = New System.Drawing.Size(59, 20)
         Me.TextBox10.TabIndex = 559
+        Me.ComboBox2.FormattingEnabled = True
+        Me.ComboBox2.Location = New System.Drawing.Point(15, 470)
+        Me.ComboBox2.Name = "ComboBox2"
+        Me.ComboBox2.Size = New System.Drawing.Size(43, 21)
+        Me.ComboBox2.TabIndex = 558
+        Me.Label11.AutoSize = True
+        Me.Label11.BackColor = System.Drawing.SystemColors.ControlDark
+        Me.Label11.Location = New System.Drawing.Point(16, 454)
+        Me.Label11.Name = "Label11"
+        Me.Label11.Size = New System.Drawing.Size(41, 13)
+        Me.Label11.TabIndex = 566
+        Me.Label11.Text = "Unità : "
+        Me.Label25.AutoSize = True
+        Me.Label25.BackColor = System.Drawing.SystemColors.ControlDark
+        Me.Label25.Font = New System.Drawing.Font("Microsoft Sans Serif", 12.7!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label25.Location = New System.Drawing.Point(645, 471)
+        Me.Label25.Name = "Label25"
+        Me.Label25.Size = New System.Drawing.Size(24, 20)
+        Me.Label25.TabIndex = 573
+        Me.Label25.Text = "%"
+        Me.PictureBox2.BackColor = System.Drawing.SystemColors.ControlDark
+        Me.PictureBox2.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        Me.PictureBox2.Location = New System.Drawing.Point(8, 443)
+        Me.PictureBox2.Name = "PictureBox2"
+        Me.PictureBox2.Size = New System.Drawing.Size(841, 59)
+        Me.PictureBox2.TabIndex = 574
+        Me.PictureBox2.TabStop = False
+        Me.Label28.AutoSize = True
+        Me.Label28.BackColor = System.Drawing.SystemColors.ControlDark
+        Me.Label28.Location = New System.Drawing.Point(11, 393)
+        Me.Label28.Name = "Label28"
+        Me.Label28.Size = New System.Drawing.Size(112, 13)
+        Me.Label28.TabIndex = 554
+        Me.Label28.Text = "Selezione intestazione"
+        Me.Label28.Visible = False
+        Me.RadioButton2.AutoSize = True
+        Me.RadioButton2.BackColor = System.Drawing.SystemColors.ControlDark
+        Me.RadioButton2.Location = New System.Drawing.Point(139, 411)
+        Me.RadioButton2.Name = "RadioButton2"
+        Me.RadioButton2.Size = New System.Drawing.Size(78, 17)
+        Me.RadioButton2.TabIndex = 553
+        Me.RadioButton2.TabStop = True
+        Me.RadioButton2.Text = "Nominativo"
+        Me.RadioButton2.UseVisualStyleBackColor = False
+        Me.RadioButton2.Visible = False
+        Me.RadioButton1.AutoSize = True
+        Me.RadioButton1.BackColor = System.Drawing.SystemColors.ControlDark
+        Me.RadioButton1.Location = New System.Drawing.Point(139, 389)
+        Me.RadioButton1.Name = "RadioButton1"
+        Me.RadioButton1.Size = New System.Drawing.Size(101, 17)
+        Me.RadioButton1.TabIndex = 552
+        Me.RadioButton1.TabStop = True
+        Me.RadioButton1.Text = "Ragione sociale"
+        Me.RadioButton1.UseVisualStyleBackColor = False
+        Me.RadioButton1.Visible = False
+        Me.TextBox22.Location = New System.Drawing.Point(223, 168)
+        Me.TextBox22.Name = "TextBox22"
+        Me.TextBox22.Size = New System.Drawing.Size(30, 20)
+        Me.TextBox22.TabIndex = 519
+        Me.Label29.AutoSize = True
+        Me.Label29.BackColor = System.Drawing.SystemColors.ControlDarkDark
+        Me.Label29.ForeColor = System.Drawing.Color.White
+        Me.Label29.Location = New System.Drawing.Point(197, 171)
+        Me.Label29.Name = "Label29"
+        Me.Label29.Size = New System.Drawing.Size(28, 13)
+        Me.Label29.TabIndex = 555
+        Me.Label29.Text = "PR :"
+        Me.PictureBox3.BackColor = System.Drawing.SystemColors.ControlDark
+        Me.PictureBox3.Location = New System.Drawing.Point(8, 382)
+        Me.PictureBox3.Name = "PictureBox3"
+        Me.PictureBox3.Size = New System.Drawing.Size(252, 52)
+        Me.PictureBox3.TabIndex = 551
+        Me.PictureBox3.TabStop = False
+        Me.PictureBox3.Visible = False
+        Me.TextBox21.Location = New System.Drawing.Point(72, 142)
+        Me.TextBox21.Name = "TextBox21"
+        Me.TextBox21.Size = New System.Drawing.Size(181, 20)
+        Me.TextBox21.TabIndex = 550
+        Me.Label27.AutoSize = True
+        Me.Label27.BackColor = System.Drawing.SystemColors.ControlDarkDark
+        Me.Label27.ForeColor = System.Drawing.Color.White
+        Me.Label27.Location = New System.Drawing.Point(30, 145)
+        Me.Label27.Name = "Label27"
+        Me.Label27.Size = New System.Drawing.Size(44, 13)
+        Me.Label27.TabIndex = 549
+        Me.Label27.Text = "Nome : "
+        Me.Label23.AutoSize = True
+        Me.Label23.BackColor = System.Drawing.SystemColors.ControlDarkDark
+        Me.Label23.ForeColor = System.Drawing.Color.White
+        Me.Label23.Location = New System.Drawing.Point(9, 91)
+        Me.Label23.Name = "Label23"
+        Me.Label23.Size = New System.Drawing.Size(64, 13)
+        Me.Label23.TabIndex = 548
+        Me.Label23.Text = "Rag. Soc. : "
+        Me.TextBox19.Location = New System.Drawing.Point(73, 114)
+        Me.TextBox19.Name = "TextBox19"
+        Me.TextBox19.Size = New System.Drawing.Size(179, 20)
+        Me.TextBox19.TabIndex = 547
+        Me.TextBox20.Location = New System.Drawing.Point(73, 88)
+        Me.TextBox20.Name = "TextBox20"
+        Me.TextBox20.Size = New System.Drawing.Size(179, 20)
+        Me.TextBox20.TabIndex = 546
+        Me.Label26.AutoSize = True
+        Me.Label26.BackColor = System.Drawing.SystemColors.ControlDarkDark
+        Me.Label26.ForeColor = System.Drawing.Color.White
+        Me.Label26.Location = New System.Drawing.Point(13, 117)
+        Me.Label26.Name = "Label26"
+        Me.Label26.Size = New System.Drawing.Size(61, 13)
+        Me.Label26.TabIndex = 545
+        Me.Label26.Text = "Cognome : "
+        Me.Label22.AutoSize = True
+        Me.Label22.BackColor = System.Drawing.SystemColors.ControlDarkDark
+        Me.Label22.ForeColor = System.Drawing.Color.White
+        Me.Label22.Location = New System.Drawing.Point(10, 249)
+        Me.Label22.Name = "Label22"
+        Me.Label22.Size = New System.Drawing.Size(41, 13)
+        Me.Label22.TabIndex = 544
+        Me.Label22.Text = "Stato : "
+        Me.TextBox18.Location = New System.Drawing.Point(56, 246)
+        Me.TextBox18.Name = "TextBox18"
+        Me.TextBox18.Size = New System.Drawing.Size(197, 20)
+        Me.TextBox18.TabIndex = 543
+        Me.Button1.BackColor = System.Drawing.SystemColors.Desktop
+        Me.Button1.ForeColor = System.Drawing.Color.White
+        Me.Button1.Location = New System.Drawing.Point(589, 9)
+        Me.Button1.Name = "Button1"
+        Me.Button1.Size = New System.Drawing.Size(103, 23)
+        Me.Button1.TabIndex = 536
+        Me.Button1.Text = "Opzioni Stampa"
+        Me.Button1.UseVisualStyleBackColor = False
+        Me.Button1.Visible = False
+        Me.CheckBox1.AutoSize = True
+        Me.CheckBox1.Location = New System.Drawing.Point(169, 340)
+        Me.CheckBox1.Name = "CheckBox1"
+        Me.CheckBox1.Size = New System.Drawing.Size(63, 17)
+        Me.CheckBox1.TabIndex = 535
+        Me.CheckBox1.Text = "Refresh"
+        Me.CheckBox1.UseVisualStyleBackColor = True
+        Me.CheckBox1.Visible = False
+        Me.TextBox6.Location = New System.Drawing.Point(238, 338)
+        Me.TextBox6.Name = "TextBox6"
+        Me.TextBox6.ReadOnly = True
+        Me.TextBox6.Size = New System.Drawing.Size(22, 20)
+        Me.TextBox6.TabIndex = 534
+        Me.TextBox6.Text = "ID"
+        Me.TextBox6.Visible = False
         Me.DataGridView2.AllowUserToAddRows = False
         Me.DataGridView2.AllowUserToDeleteRows = False
         Me.DataGridView2.AllowUserToResizeColumns = False
@@ -149,12 +578,149 @@ Partial Class InsFatturaR
         Me.Column12.Name = "Column12"
         Me.Column12.ReadOnly = True
         Me.Column12.Width = 60
+        Me.Label24.AutoSize = True
+        Me.Label24.Location = New System.Drawing.Point(467, 350)
+        Me.Label24.Name = "Label24"
+        Me.Label24.Size = New System.Drawing.Size(102, 13)
+        Me.Label24.TabIndex = 531
+        Me.Label24.Text = "Tipo di Pagamento :"
         Me.ComboBox4.FormattingEnabled = True
-        Me.ComboBox4.Location = New System.Drawing.Point(500, 363)
+        Me.ComboBox4.Location = New System.Drawing.Point(467, 366)
         Me.ComboBox4.Name = "ComboBox4"
         Me.ComboBox4.Size = New System.Drawing.Size(169, 21)
         Me.ComboBox4.TabIndex = 530
-        Me.ComboBox4.Visible = False
+        Me.Button8.BackColor = System.Drawing.SystemColors.ControlDark
+        Me.Button8.Location = New System.Drawing.Point(862, 8)
+        Me.Button8.Name = "Button8"
+        Me.Button8.Size = New System.Drawing.Size(111, 25)
+        Me.Button8.TabIndex = 529
+        Me.Button8.Text = "CANCELLA TUTTO"
+        Me.Button8.UseVisualStyleBackColor = False
+        Me.Button7.BackColor = System.Drawing.Color.RoyalBlue
+        Me.Button7.ForeColor = System.Drawing.SystemColors.ControlLightLight
+        Me.Button7.ImageAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.Button7.Location = New System.Drawing.Point(698, 8)
+        Me.Button7.Name = "Button7"
+        Me.Button7.Size = New System.Drawing.Size(158, 25)
+        Me.Button7.TabIndex = 528
+        Me.Button7.Text = "ANTEPRIMA FATTURA"
+        Me.Button7.Visible = False
+        Me.Button7.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.Button7.UseVisualStyleBackColor = False
+        Me.TextBox9.Location = New System.Drawing.Point(101, 298)
+        Me.TextBox9.Name = "TextBox9"
+        Me.TextBox9.Size = New System.Drawing.Size(152, 20)
+        Me.TextBox9.TabIndex = 526
+        Me.Label8.AutoSize = True
+        Me.Label8.BackColor = System.Drawing.SystemColors.ControlDarkDark
+        Me.Label8.ForeColor = System.Drawing.Color.White
+        Me.Label8.Location = New System.Drawing.Point(11, 301)
+        Me.Label8.Name = "Label8"
+        Me.Label8.Size = New System.Drawing.Size(85, 13)
+        Me.Label8.TabIndex = 525
+        Me.Label8.Text = "Codice Fiscale : "
+        Me.TextBox7.Location = New System.Drawing.Point(194, 220)
+        Me.TextBox7.Name = "TextBox7"
+        Me.TextBox7.Size = New System.Drawing.Size(59, 20)
+        Me.TextBox7.TabIndex = 524
+        Me.Label7.AutoSize = True
+        Me.Label7.BackColor = System.Drawing.SystemColors.ControlDarkDark
+        Me.Label7.ForeColor = System.Drawing.Color.White
+        Me.Label7.Location = New System.Drawing.Point(54, 275)
+        Me.Label7.Name = "Label7"
+        Me.Label7.Size = New System.Drawing.Size(41, 13)
+        Me.Label7.TabIndex = 523
+        Me.Label7.Text = "P.Iva : "
+        Me.TextBox5.Location = New System.Drawing.Point(76, 220)
+        Me.TextBox5.Name = "TextBox5"
+        Me.TextBox5.Size = New System.Drawing.Size(60, 20)
+        Me.TextBox5.TabIndex = 522
+        Me.Label5.AutoSize = True
+        Me.Label5.BackColor = System.Drawing.SystemColors.ControlDarkDark
+        Me.Label5.ForeColor = System.Drawing.Color.White
+        Me.Label5.Location = New System.Drawing.Point(11, 171)
+        Me.Label5.Name = "Label5"
+        Me.Label5.Size = New System.Drawing.Size(37, 13)
+        Me.Label5.TabIndex = 521
+        Me.Label5.Text = "Città : "
+        Me.TextBox4.Location = New System.Drawing.Point(47, 194)
+        Me.TextBox4.Name = "TextBox4"
+        Me.TextBox4.Size = New System.Drawing.Size(206, 20)
+        Me.TextBox4.TabIndex = 520
+        Me.Label4.AutoSize = True
+        Me.Label4.BackColor = System.Drawing.SystemColors.ControlDarkDark
+        Me.Label4.ForeColor = System.Drawing.Color.White
+        Me.Label4.Location = New System.Drawing.Point(145, 223)
+        Me.Label4.Name = "Label4"
+        Me.Label4.Size = New System.Drawing.Size(46, 13)
+        Me.Label4.TabIndex = 518
+        Me.Label4.Text = "C.A.P. : "
+        Me.TextBox3.Location = New System.Drawing.Point(47, 168)
+        Me.TextBox3.Name = "TextBox3"
+        Me.TextBox3.Size = New System.Drawing.Size(144, 20)
+        Me.TextBox3.TabIndex = 517
+        Me.Label9.AutoSize = True
+        Me.Label9.BackColor = System.Drawing.SystemColors.ControlDarkDark
+        Me.Label9.ForeColor = System.Drawing.Color.White
+        Me.Label9.Location = New System.Drawing.Point(11, 223)
+        Me.Label9.Name = "Label9"
+        Me.Label9.Size = New System.Drawing.Size(59, 13)
+        Me.Label9.TabIndex = 516
+        Me.Label9.Text = "N° civico : "
+        Me.TextBox8.Location = New System.Drawing.Point(101, 272)
+        Me.TextBox8.Name = "TextBox8"
+        Me.TextBox8.Size = New System.Drawing.Size(152, 20)
+        Me.TextBox8.TabIndex = 515
+        Me.Label10.AutoSize = True
+        Me.Label10.BackColor = System.Drawing.SystemColors.ControlDarkDark
+        Me.Label10.ForeColor = System.Drawing.Color.White
+        Me.Label10.Location = New System.Drawing.Point(10, 197)
+        Me.Label10.Name = "Label10"
+        Me.Label10.Size = New System.Drawing.Size(31, 13)
+        Me.Label10.TabIndex = 514
+        Me.Label10.Text = "Via : "
+        Me.Label3.AutoSize = True
+        Me.Label3.Location = New System.Drawing.Point(5, 36)
+        Me.Label3.Name = "Label3"
+        Me.Label3.Size = New System.Drawing.Size(127, 13)
+        Me.Label3.TabIndex = 513
+        Me.Label3.Text = "Fornitore Selezionato :"
+        Me.ComboBox1.FormattingEnabled = True
+        Me.ComboBox1.Location = New System.Drawing.Point(8, 52)
+        Me.ComboBox1.Name = "ComboBox1"
+        Me.ComboBox1.Size = New System.Drawing.Size(252, 21)
+        Me.ComboBox1.TabIndex = 510
+        Me.TextBox2.BorderStyle = System.Windows.Forms.BorderStyle.None
+        Me.TextBox2.Location = New System.Drawing.Point(266, 8)
+        Me.TextBox2.Name = "TextBox2"
+        Me.TextBox2.ReadOnly = True
+        Me.TextBox2.Size = New System.Drawing.Size(109, 13)
+        Me.TextBox2.TabIndex = 557
+        Me.TextBox2.Visible = False
+        Me.Label2.AutoSize = True
+        Me.Label2.Location = New System.Drawing.Point(185, 11)
+        Me.Label2.Name = "Label2"
+        Me.Label2.Size = New System.Drawing.Size(40, 13)
+        Me.Label2.TabIndex = 512
+        Me.Label2.Text = "Data :"
+        Me.TextBox1.BorderStyle = System.Windows.Forms.BorderStyle.None
+        Me.TextBox1.Location = New System.Drawing.Point(110, 8)
+        Me.TextBox1.Name = "TextBox1"
+        Me.TextBox1.ReadOnly = True
+        Me.TextBox1.Size = New System.Drawing.Size(54, 20)
+        Me.TextBox1.TabIndex = 556
+        Me.Label1.AutoSize = True
+        Me.Label1.Location = New System.Drawing.Point(8, 11)
+        Me.Label1.Name = "Label1"
+        Me.Label1.Size = New System.Drawing.Size(100, 13)
+        Me.Label1.TabIndex = 511
+        Me.Label1.Text = "N° registrazione :"
+        Me.PictureBox1.BackColor = System.Drawing.SystemColors.ControlDarkDark
+        Me.PictureBox1.Location = New System.Drawing.Point(8, 79)
+        Me.PictureBox1.Name = "PictureBox1"
+        Me.PictureBox1.Size = New System.Drawing.Size(252, 253)
+        Me.PictureBox1.TabIndex = 527
+        Me.PictureBox1.TabStop = False
         Me.DataGridView1.AllowUserToAddRows = False
         Me.DataGridView1.AllowUserToDeleteRows = False
         Me.DataGridView1.AllowUserToResizeColumns = False
@@ -169,6 +735,7 @@ Partial Class InsFatturaR
         Me.DataGridView1.ScrollBars = System.Windows.Forms.ScrollBars.Vertical
         Me.DataGridView1.Size = New System.Drawing.Size(709, 296)
         Me.DataGridView1.TabIndex = 532
+        Me.DataGridView1.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.Column16})
         Me.Column1.HeaderText = "Unità"
         Me.Column1.Name = "Column1"
         Me.Column1.ReadOnly = True
@@ -204,26 +771,156 @@ Partial Class InsFatturaR
         Me.Column8.Name = "Column8"
         Me.Column8.ReadOnly = True
         Me.Column8.Width = 80
+        Me.PrintPreviewDialog1.AutoScrollMargin = New System.Drawing.Size(0, 0)
+        Me.PrintPreviewDialog1.AutoScrollMinSize = New System.Drawing.Size(0, 0)
+        Me.PrintPreviewDialog1.ClientSize = New System.Drawing.Size(400, 300)
+        Me.PrintPreviewDialog1.Enabled = True
+        Me.PrintPreviewDialog1.Name = "PrintPreviewDialog1"
+        Me.PrintPreviewDialog1.Visible = False
+        Me.PrintDialog1.UseEXDialog = True
+        '
+        'ComboBox7
+        '
+        Me.ComboBox7.Location = New System.Drawing.Point(12, 615)
+        Me.ComboBox7.Name = "ComboBox7"
+        Me.ComboBox7.Size = New System.Drawing.Size(140, 21)
+        Me.ComboBox7.TabIndex = 900
+        Me.ComboBox7.Visible = False
+        '
+        'PictureBox4
+        '
+        Me.PictureBox4.Location = New System.Drawing.Point(162, 615)
+        Me.PictureBox4.Name = "PictureBox4"
+        Me.PictureBox4.Size = New System.Drawing.Size(32, 32)
+        Me.PictureBox4.TabIndex = 901
+        Me.PictureBox4.Visible = False
+        Me.PictureBox4.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        '
+        'PictureBox5
+        '
+        Me.PictureBox5.Location = New System.Drawing.Point(312, 615)
+        Me.PictureBox5.Name = "PictureBox5"
+        Me.PictureBox5.Size = New System.Drawing.Size(32, 32)
+        Me.PictureBox5.TabIndex = 902
+        Me.PictureBox5.Visible = False
+        Me.PictureBox5.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        '
+        'PictureBox6
+        '
+        Me.PictureBox6.Location = New System.Drawing.Point(462, 615)
+        Me.PictureBox6.Name = "PictureBox6"
+        Me.PictureBox6.Size = New System.Drawing.Size(32, 32)
+        Me.PictureBox6.TabIndex = 903
+        Me.PictureBox6.Visible = False
+        Me.PictureBox6.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        '
+        'Column16
+        '
+        Me.Column16.HeaderText = "Column16"
+        Me.Column16.Name = "Column16"
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.AutoScroll = True
         Me.BackColor = System.Drawing.SystemColors.Control
+        Me.Controls.Add(Me.ComboBox7)
+        Me.Controls.Add(Me.PictureBox4)
+        Me.Controls.Add(Me.PictureBox5)
+        Me.Controls.Add(Me.PictureBox6)
         Me.Controls.Add(Me.Button10)
+        Me.Controls.Add(Me.TextBox25)
+        Me.Controls.Add(Me.Label34)
+        Me.Controls.Add(Me.DateTimePicker1)
+        Me.Controls.Add(Me.TextBox24)
+        Me.Controls.Add(Me.Label31)
+        Me.Controls.Add(Me.Label32)
+        Me.Controls.Add(Me.TextBox26)
+        Me.Controls.Add(Me.Label33)
+        Me.Controls.Add(Me.TextBox17)
+        Me.Controls.Add(Me.Label21)
+        Me.Controls.Add(Me.TextBox16)
+        Me.Controls.Add(Me.Label20)
+        Me.Controls.Add(Me.TextBox15)
+        Me.Controls.Add(Me.Label19)
+        Me.Controls.Add(Me.Button9)
+        Me.Controls.Add(Me.Label30)
+        Me.Controls.Add(Me.TextBox23)
+        Me.Controls.Add(Me.Button3)
+        Me.Controls.Add(Me.Button4)
+        Me.Controls.Add(Me.Button2)
+        Me.Controls.Add(Me.Label18)
+        Me.Controls.Add(Me.TextBox13)
+        Me.Controls.Add(Me.Label17)
+        Me.Controls.Add(Me.ComboBox6)
+        Me.Controls.Add(Me.ComboBox5)
+        Me.Controls.Add(Me.Label6)
         Me.Controls.Add(Me.DataGridView3)
         Me.Controls.Add(Me.Button6)
         Me.Controls.Add(Me.Button5)
         Me.Controls.Add(Me.ComboBox3)
+        Me.Controls.Add(Me.Label16)
         Me.Controls.Add(Me.TextBox14)
+        Me.Controls.Add(Me.Label15)
+        Me.Controls.Add(Me.Label14)
         Me.Controls.Add(Me.TextBox12)
+        Me.Controls.Add(Me.Label13)
+        Me.Controls.Add(Me.TextBox11)
+        Me.Controls.Add(Me.Label12)
         Me.Controls.Add(Me.TextBox10)
+        Me.Controls.Add(Me.ComboBox2)
+        Me.Controls.Add(Me.Label11)
+        Me.Controls.Add(Me.Label25)
+        Me.Controls.Add(Me.PictureBox2)
+        Me.Controls.Add(Me.Label28)
+        Me.Controls.Add(Me.RadioButton2)
+        Me.Controls.Add(Me.RadioButton1)
+        Me.Controls.Add(Me.TextBox22)
+        Me.Controls.Add(Me.Label29)
+        Me.Controls.Add(Me.PictureBox3)
+        Me.Controls.Add(Me.TextBox21)
+        Me.Controls.Add(Me.Label27)
+        Me.Controls.Add(Me.Label23)
+        Me.Controls.Add(Me.TextBox19)
+        Me.Controls.Add(Me.TextBox20)
+        Me.Controls.Add(Me.Label26)
+        Me.Controls.Add(Me.Label22)
+        Me.Controls.Add(Me.TextBox18)
+        Me.Controls.Add(Me.Button1)
+        Me.Controls.Add(Me.CheckBox1)
+        Me.Controls.Add(Me.TextBox6)
         Me.Controls.Add(Me.DataGridView2)
+        Me.Controls.Add(Me.Label24)
         Me.Controls.Add(Me.ComboBox4)
+        Me.Controls.Add(Me.Button8)
+        Me.Controls.Add(Me.Button7)
+        Me.Controls.Add(Me.TextBox9)
+        Me.Controls.Add(Me.Label8)
+        Me.Controls.Add(Me.TextBox7)
+        Me.Controls.Add(Me.Label7)
+        Me.Controls.Add(Me.TextBox5)
+        Me.Controls.Add(Me.Label5)
+        Me.Controls.Add(Me.TextBox4)
+        Me.Controls.Add(Me.Label4)
+        Me.Controls.Add(Me.TextBox3)
+        Me.Controls.Add(Me.Label9)
+        Me.Controls.Add(Me.TextBox8)
+        Me.Controls.Add(Me.Label10)
+        Me.Controls.Add(Me.Label3)
+        Me.Controls.Add(Me.ComboBox1)
+        Me.Controls.Add(Me.TextBox2)
+        Me.Controls.Add(Me.Label2)
+        Me.Controls.Add(Me.TextBox1)
+        Me.Controls.Add(Me.Label1)
+        Me.Controls.Add(Me.PictureBox1)
         Me.Controls.Add(Me.DataGridView1)
+        Me.ClientSize = New System.Drawing.Size(990, 600)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.Fixed3D
         Me.Name = "InsFatturaR"
         Me.StartPosition = System.Windows.Forms.FormStartPosition.Manual
         Me.Text = "Registra Fattura"
         CType(Me.DataGridView3, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.PictureBox2, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.PictureBox3, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.DataGridView2, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.PictureBox1, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.DataGridView1, System.ComponentModel.ISupportInitialize).EndInit()
 
     End Sub
@@ -243,4 +940,88 @@ Partial Class InsFatturaR
     Friend WithEvents Column13 As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents Column14 As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents Column15 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Button1 As System.Windows.Forms.Button
+    Friend WithEvents Button2 As System.Windows.Forms.Button
+    Friend WithEvents Button3 As System.Windows.Forms.Button
+    Friend WithEvents Button4 As System.Windows.Forms.Button
+    Friend WithEvents Button7 As System.Windows.Forms.Button
+    Friend WithEvents Button8 As System.Windows.Forms.Button
+    Friend WithEvents Button9 As System.Windows.Forms.Button
+    Friend WithEvents CheckBox1 As System.Windows.Forms.CheckBox
+    Friend WithEvents Column16 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents ComboBox1 As System.Windows.Forms.ComboBox
+    Friend WithEvents ComboBox2 As System.Windows.Forms.ComboBox
+    Friend WithEvents ComboBox5 As System.Windows.Forms.ComboBox
+    Friend WithEvents ComboBox6 As System.Windows.Forms.ComboBox
+    Friend WithEvents ComboBox7 As System.Windows.Forms.ComboBox
+    Friend WithEvents DateTimePicker1 As System.Windows.Forms.DateTimePicker
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents Label10 As System.Windows.Forms.Label
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents Label13 As System.Windows.Forms.Label
+    Friend WithEvents Label14 As System.Windows.Forms.Label
+    Friend WithEvents Label15 As System.Windows.Forms.Label
+    Friend WithEvents Label16 As System.Windows.Forms.Label
+    Friend WithEvents Label17 As System.Windows.Forms.Label
+    Friend WithEvents Label18 As System.Windows.Forms.Label
+    Friend WithEvents Label19 As System.Windows.Forms.Label
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents Label20 As System.Windows.Forms.Label
+    Friend WithEvents Label21 As System.Windows.Forms.Label
+    Friend WithEvents Label22 As System.Windows.Forms.Label
+    Friend WithEvents Label23 As System.Windows.Forms.Label
+    Friend WithEvents Label24 As System.Windows.Forms.Label
+    Friend WithEvents Label25 As System.Windows.Forms.Label
+    Friend WithEvents Label26 As System.Windows.Forms.Label
+    Friend WithEvents Label27 As System.Windows.Forms.Label
+    Friend WithEvents Label28 As System.Windows.Forms.Label
+    Friend WithEvents Label29 As System.Windows.Forms.Label
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents Label30 As System.Windows.Forms.Label
+    Friend WithEvents Label31 As System.Windows.Forms.Label
+    Friend WithEvents Label32 As System.Windows.Forms.Label
+    Friend WithEvents Label33 As System.Windows.Forms.Label
+    Friend WithEvents Label34 As System.Windows.Forms.Label
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents PictureBox1 As System.Windows.Forms.PictureBox
+    Friend WithEvents PictureBox2 As System.Windows.Forms.PictureBox
+    Friend WithEvents PictureBox3 As System.Windows.Forms.PictureBox
+    Friend WithEvents PictureBox4 As System.Windows.Forms.PictureBox
+    Friend WithEvents PictureBox5 As System.Windows.Forms.PictureBox
+    Friend WithEvents PictureBox6 As System.Windows.Forms.PictureBox
+    Friend WithEvents PrintDialog1 As System.Windows.Forms.PrintDialog
+    Friend WithEvents PrintDocument1 As Printing.PrintDocument
+    Friend WithEvents PrintDocument2 As Printing.PrintDocument
+    Friend WithEvents PrintPreviewDialog1 As System.Windows.Forms.PrintPreviewDialog
+    Friend WithEvents RadioButton1 As System.Windows.Forms.RadioButton
+    Friend WithEvents RadioButton2 As System.Windows.Forms.RadioButton
+    Friend WithEvents TextBox1 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox11 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox13 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox15 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox16 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox17 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox18 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox19 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox2 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox20 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox21 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox22 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox23 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox24 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox25 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox26 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox3 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox4 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox5 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox6 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox7 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox8 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox9 As System.Windows.Forms.TextBox
 End Class

@@ -1,4 +1,5 @@
 Imports System.IO
+Imports System.Data.OleDb
 Imports MySql.Data.MySqlClient
 Partial Public Class InsFatturaR
     Inherits System.Windows.Forms.Form
@@ -366,9 +367,135 @@ Errore:
     End Sub
 
 
+    ''' <summary>
+    ''' The register number restarts every year: the highest number of the year of the invoice's
+    ''' date, plus one.
+    ''' </summary>
     Private Sub numerofattura()
+        If objConnection.State = ConnectionState.Closed Then objConnection.Open()
+        Dim comando As New OleDbCommand("SELECT max(Numero) FROM FattureR WHERE Anno=? AND Numerazione=''", objConnection)
+        comando.Parameters.AddWithValue("?", DateTimePicker1.Value.Year)
+        Dim numero As Object = comando.ExecuteScalar()
+        TextBox1.Text = If(IsDBNull(numero) Or numero Is Nothing, 0, CInt(numero)) + 1
+        objConnection.Close()
     End Sub
 
     Private Sub inserisciriga()
+
+        Try
+
+            ' Every later write targets Rows.Count - 1, taken to be the row just added here.
+            DataGridView1.Rows.Add(1)
+
+            Dim Decimali
+            Dim Perc_Sconto As Integer
+            Dim Line_Price As Double
+            Dim Price As Double
+
+            ' A price text with exactly one comma is taken as already having decimals, so nothing
+            ' is appended; otherwise ",00" is added, e.g. "12" is shown as "12,00".
+            If UBound(Split(TextBox12.Text, ",")) = 1 Then
+                Decimali = ""
+            Else
+                Decimali = ",00"
+            End If
+
+            DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(0).Value = ComboBox2.Text
+            DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(1).Value = TextBox10.Text 'qta
+            DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(2).Value = ComboBox5.Text
+            DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(3).Value = TextBox11.Text
+
+            Double.TryParse(TextBox12.Text, Price)
+
+
+            DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(4).Value = Math.Round(Price, 2, MidpointRounding.AwayFromZero).ToString & Decimali
+
+            ' Cell 9 keeps the price to 3 decimals. CellClick reloads the price from this cell,
+            ' and the VAT term of the no-discount total reads it.
+            DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(9).Value = Math.Round(Price, 3, MidpointRounding.AwayFromZero).ToString & Decimali '3 decimali prezzo
+
+
+            ' A zero rate is stored as the number 0, which controlloartiva still matches against
+            ' "0".
+            If ComboBox3.Text = "0" Then
+                DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(6).Value = 0
+                ARTIVA = 1
+                ComboBox6.Enabled = False
+
+            Else
+                DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(6).Value = ComboBox3.Text 'iva
+            End If
+
+            If UBound(Split(TextBox14.Text, ",")) = 1 Then
+                Decimali = ""
+            Else
+                Decimali = ",00"
+            End If
+
+            ' Cell 7 is an absolute amount, not a percentage. Multiplying by 1 forces a numeric
+            ' conversion, so non-numeric discount text raises an error that goes to the Catch.
+            DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value = (1 * TextBox14.Text & Decimali) 'sconto
+
+
+            ' Cell 5 is the gross amount, qty * cell 4. With qty 2, price 10 and discount 5,
+            ' Imponibile is 20 - 5 = 15.
+            DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(5).Value = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(1).Value * DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(4).Value 'totale lordo
+
+            Dim Imponibile As Double = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(5).Value - DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value
+
+
+            ' Int truncates, so a discount below 1, such as 0,50, takes the Else branch. That
+            ' branch still subtracts cell 7.
+            If Int(TextBox14.Text) <> 0 Then 'se sconto ciclo
+
+                Dim Prezzo_arr As Double = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(9).Value 'prezzo senza decimali
+                Dim Sconto1 As Double = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value 'sconto
+                Dim quantita As Double = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(1).Value
+
+                ' Perc_Sconto takes the VAT rate from cell 6. As an Integer, a fractional rate is
+                ' rounded to a whole number.
+                Perc_Sconto = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(6).Value
+
+                Dim Prezzo_arr2
+                ' Cell 8 is the line total with VAT: (price + (price - discount/qty) * rate/100) *
+                ' qty - discount. Price 10, qty 2, discount 4, rate 22: (10 + 8 * 0,22) * 2 - 4 =
+                ' 19,52, which equals 16 net plus 3,52 VAT.
+                Line_Price = Math.Round(Prezzo_arr * quantita - Sconto1, 2, MidpointRounding.AwayFromZero)
+                Dim Line_Sconto1 = Math.Round(Line_Price * Perc_Sconto / 100, 2, MidpointRounding.AwayFromZero)
+                Prezzo_arr2 = Math.Round((Prezzo_arr + ((Prezzo_arr - (Sconto1 / quantita)) * Perc_Sconto / 100)) * quantita - Sconto1, 2, MidpointRounding.AwayFromZero)
+
+                DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(8).Value = Prezzo_arr2
+
+            Else
+
+                Double.TryParse(TextBox12.Text, Price)
+                Dim Prez = Math.Round(Price, 3, MidpointRounding.AwayFromZero)
+                ' Without a discount, cell 8 is round(price + cell 9 * rate/100 - cell 7, 2) *
+                ' qty, rounded again. Price 10, rate 22, qty 3: 12,20 * 3 = 36,60.
+                Price = (Prez.ToString & Decimali)
+
+                'ATTUALE aggiornato da Articolidescrizione:  ok doppio sconto, prezzo senza decimali
+                DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(8).Value = Math.Round(Math.Round((Price + (DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(9).Value * (DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(6).Value / 100)) - DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value), 2, MidpointRounding.AwayFromZero) * DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(1).Value, 2, MidpointRounding.AwayFromZero)
+
+            End If
+
+            If Err.Number <> 0 Then
+                MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
+                Dim SaveResult As String = Application.StartupPath & "\Error.log"
+                File.AppendAllText(SaveResult, Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description + ControlChars.NewLine)
+                Exit Sub
+            End If
+
+        Catch
+            ' In the Catch, Err holds the caught exception's number and description. Erl is 0
+            ' because no line carries a numeric label.
+            If Err.Number <> 0 Then
+                MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
+                Dim SaveResult As String = Application.StartupPath & "\Error.log"
+                File.AppendAllText(SaveResult, Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description + ControlChars.NewLine)
+                Exit Sub
+            End If
+        End Try
+
     End Sub
 End Class
