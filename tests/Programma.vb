@@ -209,6 +209,54 @@ Friend Module Programma
         End Using
     End Function
 
+    ' What stampa prints, as PDF files: the cups-pdf printer (stubs/print/setup) set to write in a fresh
+    ' folder once the jobs still queued have gone out, stampa run with each print preview printed and
+    ' closed through its own buttons, as a user does, then the PDFs, once quanti have come and the
+    ' queue is empty again (a minute at most each).
+    Function StampaPdf(ByVal stampa As Action, Optional ByVal quanti As Integer = 1) As String()
+        CodaVuota()
+        Dim cartella As String = Path.Combine(Application.StartupPath, "Stampe")
+        If Directory.Exists(cartella) Then Directory.Delete(cartella, True)
+        EseguiStub("print", "setup", """" & cartella & """")
+        Dim timer As New Timer With {.Interval = 100}
+        AddHandler timer.Tick, Sub()
+                                   For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                                       If f.GetType().Name = "PrintPreviewDialog" AndAlso f.Visible Then
+                                           Dim pulsanti As ToolStripItemCollection = f.Controls.OfType(Of ToolStrip)().Single().Items
+                                           pulsanti("Stampa").PerformClick()
+                                           pulsanti("Chiudi").PerformClick()
+                                       End If
+                                   Next
+                               End Sub
+        timer.Start()
+        Try
+            stampa()
+        Finally
+            timer.Stop()
+        End Try
+        Dim pdf As String() = {}
+        For i As Integer = 1 To 300
+            pdf = Directory.GetFiles(cartella, "*.pdf", SearchOption.AllDirectories)
+            If pdf.Length >= quanti Then Exit For
+            Threading.Thread.Sleep(200)
+        Next
+        CodaVuota()
+        Threading.Thread.Sleep(500)
+        Return Directory.GetFiles(cartella, "*.pdf", SearchOption.AllDirectories)
+    End Function
+
+    ' Waits until the printer's queue (lpstat -o) is empty.
+    Private Sub CodaVuota()
+        For i As Integer = 1 To 300
+            Using p As Process = Process.Start(New ProcessStartInfo("lpstat", "-o") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+                Dim coda As String = p.StandardOutput.ReadToEnd()
+                p.WaitForExit()
+                If coda.Trim() = "" Then Exit Sub
+            End Using
+            Threading.Thread.Sleep(200)
+        Next
+    End Sub
+
     ' A script of the stand-ins (stubs/cartella/script), run to its end; it must succeed.
     Sub EseguiStub(ByVal cartella As String, ByVal script As String, Optional ByVal argomenti As String = "")
         Using p As Process = Process.Start(New ProcessStartInfo(Radice("stubs", cartella, script), argomenti) With {.UseShellExecute = False})
