@@ -588,7 +588,7 @@ Public Class Magazzino
     End Sub
 
     ' Two warehouses and two items, with their Materiale rows and a load each into Centrale.
-    Friend Const DueMerci As String =
+    Private Const DueMerci As String =
         "INSERT INTO Magazzino (ID,Nome) VALUES (1,'Centrale'),(2,'Vetrina');" &
         "INSERT INTO Merce (ID,CODBAR,CODINT,Campo1,Campo2,Campo7) VALUES (1,'4006381333931','RB1','RB2140',60,130),(2,'8001234567897','AS1','Astuccio',1,5);" &
         "INSERT INTO Materiale (Nome,CodInterno,PrezzoV,PrezzoA,Merce,IVAConsigliata) VALUES ('RB2140','RB1',130,60,1,'22'),('Astuccio','AS1',5,1,2,'22');" &
@@ -615,7 +615,7 @@ Public Class Magazzino
 
     ' Two warehouses, an item, and a received invoice of three lines: the item, a new code, a
     ' transport without code.
-    Friend Shared Function FatturaRicevuta() As String
+    Private Shared Function FatturaRicevuta() As String
         Return "INSERT INTO Magazzino (Nome) VALUES ('Centrale'),('Vetrina');" &
                "INSERT INTO Merce (CODBAR,CODINT,Campo1) VALUES ('4006381333931','','RB2140');" &
                "INSERT INTO FattureR (ID,Numero,Giorno,Mese,Anno) VALUES (7,12,3,5,2026);" &
@@ -676,7 +676,7 @@ Public Class Magazzino
         Return pdf
     End Function
 
-    Friend Shared Sub MySqlEsegui(ByVal sql As String)
+    Private Shared Sub MySqlEsegui(ByVal sql As String)
         Using cn As New MySqlConnection(Server)
             cn.Open()
             Call New MySqlCommand(sql, cn).ExecuteNonQuery()
