@@ -198,6 +198,160 @@ Public Class Fornitori
         Assert.IsFalse(IO.File.Exists(IO.Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
     End Sub
 
+    ' Anagrafiche > Calendario: the year from this month on, today marked.
+    <Test>
+    Public Sub CalendarioMostraLAnno()
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Try
+            Premi(principale, "CalendarioToolStripMenuItem")
+            Dim calendario As MonthCalendar = Casella(Modulo("Calendario"), "MonthCalendar1")
+            Assert.IsTrue(calendario.Visible)
+            Assert.AreEqual(Date.Today, calendario.TodayDate)
+            Assert.AreEqual(New Drawing.Size(4, 3), calendario.CalendarDimensions)
+            Assert.AreEqual(0, messaggi.Count, String.Join(" / ", messaggi))
+        Finally
+            Esci(principale)
+        End Try
+    End Sub
+
+    ' Scadenzario > Giornaliero (ScadenzarioG), with two clients: today's list on opening, a new
+    ' appointment with no client and one with the second client, the first modified, duplicated,
+    ' marked done and deleted, and the second client's card opened from its appointment.
+    <Test>
+    Public Sub ScadenzarioGiornalieroAppuntamenti()
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Try
+            Sqlite("Database.mdb", "INSERT INTO Anagrafica (RagioneSociale,Cognome,Nome,DataNascita) VALUES ('','Rossi','Mario','1970-01-01 00:00:00'),('','Verdi','Luca','1980-01-01 00:00:00')")
+            Dim verdi As String = Sqlite("Database.mdb", "SELECT ID FROM Anagrafica WHERE Cognome='Verdi'")
+            Premi(principale, "GiornalieroToolStripMenuItem")
+            Dim agenda As Form = Modulo("ScadenzarioG")
+            Dim elenco As DataGridView = Griglia(agenda, "DataGridView2")
+            Dim clienti As ComboBox = Casella(agenda, "ComboBox5")
+            Assert.AreEqual({"Rossi Mario", "Verdi Luca"}, clienti.Items.Cast(Of String).ToArray())
+
+            Casella(agenda, "ComboBox2").Text = "10:00"
+            Scrivi(agenda, "TextBox1", "Mario", "TextBox8", "Negozio", "TextBox2", "Ordine", "TextBox26", "Ordinare le lenti")
+            Premi(agenda, "Button1")
+            Assert.AreEqual("La scadenza è stata inserita.", messaggi.Last())
+            Assert.AreEqual(1, elenco.RowCount)
+            Assert.AreEqual("", Casella(agenda, "TextBox26").Text)
+
+            clienti.SelectedIndex = 1
+            CType(Casella(agenda, "CheckBox4"), CheckBox).Checked = True
+            Casella(agenda, "ComboBox2").Text = "11:00"
+            Scrivi(agenda, "TextBox1", "Mario", "TextBox8", "Verdi Luca", "TextBox2", "Visita")
+            Premi(agenda, "Button1")
+            Assert.AreEqual("0|10|Ordinare le lenti" & vbLf & verdi & "|11|", Sqlite("Database.mdb", "SELECT Cliente,Orario,Nota1 FROM Scadenzario ORDER BY Orario"))
+            Assert.AreEqual(2, elenco.RowCount)
+            Assert.AreEqual("Verdi Luca", elenco.Rows(1).Cells(5).Value)
+
+            Clicca(elenco, 0)
+            Assert.AreEqual("Ordinare le lenti|10:00", Casella(agenda, "TextBox26").Text & "|" & Casella(agenda, "ComboBox2").Text)
+            Scrivi(agenda, "TextBox26", "Ordinate 2 lenti")
+            Premi(agenda, "Button2")
+            Assert.AreEqual("La scadenza è stata modificata.", messaggi.Last())
+            Clicca(elenco, 0)
+            Premi(agenda, "Button7")
+            Assert.AreEqual("Ordinate 2 lenti" & vbLf & "Ordinate 2 lenti", Sqlite("Database.mdb", "SELECT Nota1 FROM Scadenzario WHERE Orario=10"))
+            Assert.AreEqual(3, elenco.RowCount)
+            Clicca(elenco, 0)
+            Premi(agenda, "Button6")
+            Assert.AreEqual("La scadenza è stata segnata come fatta.", messaggi.Last())
+            Assert.AreEqual("S", Sqlite("Database.mdb", "SELECT Fatto FROM Scadenzario WHERE ID=" & elenco.Rows(0).Cells(0).Value))
+            Clicca(elenco, 1)
+            Premi(agenda, "Button3")
+            Assert.AreEqual("La scadenza è stata eliminata.", messaggi.Last())
+            Assert.AreEqual("2", Sqlite("Database.mdb", "SELECT count(*) FROM Scadenzario"))
+            Assert.AreEqual(2, elenco.RowCount)
+
+            ' The appointment of the client: its card (the patient's, out of the optician's menu),
+            ' which reads the client from the agenda by the code "5".
+            Clicca(elenco, 1)
+            Assert.AreEqual(verdi, Casella(agenda, "TextBox10").Text)
+            Premi(agenda, "Button9")
+            Assert.AreEqual("5", Casella(principale, "TextSchedaCli").Text)
+            Assert.IsTrue(Modulo(If(Casella(principale, "TextBoxMenuOculista").Text = "Ottica", "SchedaCliente", "SchedaPaziente")).Visible)
+        Finally
+            Esci(principale)
+        End Try
+        Assert.IsFalse(IO.File.Exists(IO.Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+    End Sub
+
+    ' Scadenzario > Settimanale, Mensile, Annuale: the appointments of the week, month and year of
+    ' the day chosen, the next week's, and the card of an appointment's client.
+    <Test>
+    Public Sub ScadenzarioSettimanaleMensileAnnuale()
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Try
+            Dim cliente As String = ScadenzePerPeriodi(False)
+            Dim elenco As DataGridView = Periodo(principale, "SettimanaleToolStripMenuItem", "Scadenzario")
+            Assert.AreEqual("13/06/2022 Lun", Righe(elenco))
+            Premi(Modulo("Scadenzario"), "Button2")
+            Assert.AreEqual("20/06/2022 Lun2", Righe(elenco))
+            Premi(Modulo("Scadenzario"), "Button1")
+            Clicca(elenco, 0)
+            Assert.AreEqual(cliente, Casella(Modulo("Scadenzario"), "TextBox10").Text)
+            Premi(Modulo("Scadenzario"), "Button4")
+            Assert.AreEqual("2", Casella(principale, "TextSchedaCli").Text)
+            Assert.IsTrue(Modulo(If(Casella(principale, "TextBoxMenuOculista").Text = "Ottica", "SchedaCliente", "SchedaPaziente")).Visible)
+
+            Assert.AreEqual("13/06/2022 Lun|20/06/2022 Lun2", Righe(Periodo(principale, "MensileToolStripMenuItem", "ScadenzarioM")))
+            Assert.AreEqual("13/06/2022 Lun|20/06/2022 Lun2|05/07/2022 Lug", Righe(Periodo(principale, "AnnualeToolStripMenuItem", "ScadenzarioA")))
+            Assert.AreEqual("L'avvio di questa funzione potrebbe richiedere molto tempo." & vbCr & vbLf & "Procedere?", messaggi.Single())
+        Finally
+            Esci(principale)
+        End Try
+    End Sub
+
+    <Test>
+    Public Sub zScadenzarioSettimanaleSuMariaDB()
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Try
+            PassaAMySql(principale)
+            ScadenzePerPeriodi(True)
+            Dim elenco As DataGridView = Periodo(principale, "SettimanaleToolStripMenuItem", "zScadenzario")
+            Assert.AreEqual("13/06/2022 Lun", Righe(elenco))
+            Premi(Modulo("zScadenzario"), "Button2")
+            Assert.AreEqual("20/06/2022 Lun2", Righe(elenco))
+        Finally
+            Esci(principale)
+        End Try
+    End Sub
+
+    ' Four appointments: Monday 13 and 20 June 2022, 5 July 2022, 10 January 2023; the first for a client, whose ID is returned.
+    Private Shared Function ScadenzePerPeriodi(ByVal remoto As Boolean) As String
+        Leggi(remoto, "INSERT INTO Anagrafica (RagioneSociale,Cognome,Nome,DataNascita) VALUES ('','Verdi','Luca','1980-01-01')")
+        Dim cliente As String = Leggi(remoto, "SELECT ID FROM Anagrafica")
+        For Each riga As String In {"'2022-06-13',9,'Lun'," & cliente, "'2022-06-20',10,'Lun2',0", "'2022-07-05',11,'Lug',0", "'2023-01-10',12,'Gen',0"}
+            Leggi(remoto, "INSERT INTO Scadenzario (Data,Orario,Campo2,Cliente) VALUES (" & riga & ")")
+        Next
+        Return cliente
+    End Function
+
+    ' A period's list opened from its menu item on Wednesday 15 June 2022, as its user chooses the day.
+    Private Shared Function Periodo(ByVal principale As Form, ByVal voce As String, ByVal form As String) As DataGridView
+        Premi(principale, voce)
+        CType(Casella(Modulo(form), "DateTimePicker1"), DateTimePicker).Value = #6/15/2022#
+        Premi(Modulo(form), "Button3")
+        Return Griglia(Modulo(form), "DataGridView1")
+    End Function
+
+    ' The rows of a period's list: date and type.
+    Private Shared Function Righe(ByVal elenco As DataGridView) As String
+        Return String.Join("|", elenco.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells(1).Value & " " & r.Cells(3).Value))
+    End Function
+
+    ' A row of a list clicked, as its user clicks it.
+    Private Shared Sub Clicca(ByVal griglia As DataGridView, ByVal riga As Integer)
+        griglia.CurrentCell = griglia.Rows(riga).Cells(1)
+        GetType(DataGridView).GetMethod("OnCellClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(griglia, New Object() {New DataGridViewCellEventArgs(1, riga)})
+        Application.DoEvents()
+    End Sub
+
     ' A button of the form clicked, as its user clicks it.
     Private Shared Sub Premi(ByVal form As Form, ByVal pulsante As String)
         Dim controllo As Object = Casella(form, pulsante)
@@ -223,7 +377,7 @@ Public Class Fornitori
 
     ' The rows of a query, on the Access file or on MariaDB: values joined by |, rows by newline.
     Private Shared Function Leggi(ByVal remoto As Boolean, ByVal sql As String) As String
-        If Not remoto Then Return Sqlite("Database.mdb", sql.Replace("'2000-01-01'", "'2000-01-01 00:00:00'"))
+        If Not remoto Then Return Sqlite("Database.mdb", Text.RegularExpressions.Regex.Replace(sql, "'(\d{4}-\d\d-\d\d)'", "'$1 00:00:00'"))
         Dim righe As New List(Of String)
         Using cn As New MySqlConnection("Data Source=127.0.0.1;Database=contabilita;User=ottica;Password=ottica;")
             cn.Open()

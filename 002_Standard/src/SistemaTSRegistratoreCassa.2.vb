@@ -13,7 +13,7 @@ Partial Public Class SistemaTSRegistratoreCassa
     Dim CodSSA As String
     Dim CodFiscP As String
     Dim PivaP As String
-    Dim RagSociale As String
+    Dim RagSociale As String = ""
     Dim Indirizzo As String
     Dim Nciv As String
     Dim CAP As String
@@ -65,7 +65,7 @@ Partial Public Class SistemaTSRegistratoreCassa
                 ' The owner-data form opens only when TextBoxiAccount reads "0". Closing it
                 ' first makes it show again as a child of this form.
                 SistemaTSdati.Close()
-                SistemaTSdati.MdiParent = Me
+                SistemaTSdati.MdiParent = Principale
                 SistemaTSdati.Show()
             End If
         Else
