@@ -470,28 +470,27 @@ ErrorHandler:
         Next
         cmd.ExecuteNonQuery()
 
-        ' The supplier as shown in the form's boxes, which riempidaticlienti filled from Fornitori.
-        Dim Intestazione1 As String
-        If RadioButton1.Checked = True Then
-            Intestazione1 = "R"
-        Else
-            Intestazione1 = "CN"
+        ' The supplier as Fornitori holds it (read by position, as zInsDDT reads it: RagioneSociale,
+        ' Cognome, Nome, ResVia, ResN, ResCap, ResCitta, Piva, CodiceFiscale, ResStato,
+        ' ResProvincia), or as the boxes show it when the supplier is no longer there.
+        Dim Fornitore() As String = {TextBox20.Text, TextBox19.Text, TextBox21.Text, TextBox4.Text, TextBox5.Text, TextBox7.Text, TextBox3.Text, TextBox8.Text, TextBox9.Text, TextBox18.Text, TextBox22.Text}
+        cmd = New OleDbCommand("SELECT * FROM Fornitori WHERE ID=?", objConnection)
+        cmd.Parameters.AddWithValue("@ID", CLIENTE(ComboBox1.SelectedIndex))
+        rs = cmd.ExecuteReader
+        If rs.Read() Then
+            Dim Colonne() As Integer = {1, 2, 3, 8, 9, 10, 7, 17, 4, 11, 31}
+            For i As Integer = 0 To 10
+                Fornitore(i) = rs.Item(Colonne(i)).ToString
+            Next
         End If
+        rs.Close()
         sSQL = "INSERT INTO ClienteDDT (Fattura,RagSociale,Cognome,Nome,Via,N,CAP,Città,Piva,CF,Stato,Provincia,Intestazione) VALUES (?,?,?,?,?,?,?,?,?,?,?,?,?)"
         cmd = New OleDbCommand(sSQL, objConnection)
         cmd.Parameters.AddWithValue("@Fattura", Fattura)
-        cmd.Parameters.AddWithValue("@RagSociale", TextBox20.Text)
-        cmd.Parameters.AddWithValue("@Cognome", TextBox19.Text)
-        cmd.Parameters.AddWithValue("@Nome", TextBox21.Text)
-        cmd.Parameters.AddWithValue("@Via", TextBox4.Text)
-        cmd.Parameters.AddWithValue("@N", TextBox5.Text)
-        cmd.Parameters.AddWithValue("@CAP", TextBox7.Text)
-        cmd.Parameters.AddWithValue("@Citta", TextBox3.Text)
-        cmd.Parameters.AddWithValue("@Piva", TextBox8.Text)
-        cmd.Parameters.AddWithValue("@CF", TextBox9.Text)
-        cmd.Parameters.AddWithValue("@Stato", TextBox18.Text)
-        cmd.Parameters.AddWithValue("@Provincia", TextBox22.Text)
-        cmd.Parameters.AddWithValue("@Intestazione", Intestazione1)
+        For i As Integer = 0 To 10
+            cmd.Parameters.AddWithValue("@Campo" & i, Fornitore(i))
+        Next
+        cmd.Parameters.AddWithValue("@Intestazione", If(RadioButton1.Checked, "R", "CN"))
         cmd.ExecuteNonQuery()
 
         ' Grid columns: 0 Un, 1 Quantità, 2 CODICE, 3 Descrizione, 4 PrezzoUni, 6 rate (0 when exempt),

@@ -201,7 +201,6 @@ ERR_RiempiDaBarCode:
     End Sub
 
     Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
-        ModFornitore.MdiParent = Principale
         ModFornitore.Show()
     End Sub
 
