@@ -162,6 +162,30 @@ Public Class Documenti
         Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
     End Sub
 
+    ' IMMEDIATA emits the quote to the client typed in the boxes, not picked from the list.
+    <Test>
+    Public Sub NuovoPreventivoImmediatoAlClienteScrittoAMano()
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Inizia(messaggi, False)
+        Try
+            Premi(principale, "ToolStripMenuItem42")
+            Dim preventivo As Form = Modulo("InsPreventivo")
+            Casella(preventivo, "TextBox19").Text = "Gialli"
+            Casella(preventivo, "TextBox21").Text = "Marco"
+            Scegli(preventivo, "ComboBox4", 0)
+            Riga(preventivo, "1", "Occhiali", "80,00", "22")
+            Clic(preventivo, "Button2")
+            ' The notice of a client not in the register, then the usual ones.
+            Assert.AreEqual(3, messaggi.Count, String.Join(" / ", messaggi))
+            StringAssert.StartsWith("I Dati del Cliente sono stati rimossi dal DataBase!", messaggi(0))
+            Assert.AreEqual({"Preventivo emesso", "Si desidera stampare 2 copie del preventivo appena emesso?"}, messaggi.Skip(1).ToArray())
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual("Gialli|Marco", Leggi(False, "SELECT Cognome,Nome FROM ClientePreventivo"))
+        Assert.AreEqual("Occhiali|1", Leggi(False, "SELECT Descrizione,Quantità FROM ContenutoPreventivo"))
+    End Sub
+
     <Test>
     Public Sub RevisionaPreventivoRiscriveClienteERighe()
         RevisionaPreventivo(False)
