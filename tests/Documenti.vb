@@ -22,20 +22,15 @@ Public Class Documenti
 
     Private Shared Sub EmettiDDT(ByVal remota As Boolean)
         Dim cartella As String = Stampante()
-        Dim messaggi As New List(Of String)
-        Dim principale As Form = Inizia(messaggi, remota)
-        Try
-            Dim ddt As Form = Emetti(principale, "EmettiToolStripMenuItem", If(remota, "zInsDDT", "InsDDT"))
-            Assert.AreEqual({"DDT emesso", "Si desidera stampare 2 copie del DDT appena emesso?"}, messaggi.ToArray())
-            Assert.AreEqual("2", Casella(ddt, "TextBox1").Text)
-        Finally
-            Esci(principale)
-        End Try
+        Prova(remota, Sub(principale, messaggi)
+                          Dim ddt As Form = Documento(principale, "DDT", remota)
+                          Assert.AreEqual({"DDT emesso", "Si desidera stampare 2 copie del DDT appena emesso?"}, messaggi.ToArray())
+                          Assert.AreEqual("2", Casella(ddt, "TextBox1").Text)
+                      End Sub)
         Assert.AreEqual("1|" & Now.Year & "|Contanti|Riparazione", Leggi(remota, "SELECT Numero,Anno,Pagamento,nota01 FROM DDT"))
         Assert.AreEqual("Lenti Srl|Bianchi|Mario|Roma", Leggi(remota, "SELECT RagSociale,Cognome,Nome,Città FROM ClienteDDT"))
         Assert.AreEqual("Montatura|2|50|0" & vbLf & "Astuccio|1|5|0", Leggi(remota, "SELECT Descrizione,Quantità,PrezzoUni,CAST(ROUND(AliquotaIVA*100) AS INTEGER) FROM ContenutoDDT ORDER BY ID"))
         Assert.GreaterOrEqual(Pdf(cartella, 2).Length, 2)
-        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
     End Sub
 
     <Test>
@@ -49,27 +44,16 @@ Public Class Documenti
     End Sub
 
     Private Shared Sub ModificaDDT(ByVal remota As Boolean)
-        Dim messaggi As New List(Of String)
-        Dim principale As Form = Inizia(messaggi, remota)
-        Try
-            Emetti(principale, "EmettiToolStripMenuItem", If(remota, "zInsDDT", "InsDDT"))
-            messaggi.Clear()
-            Premi(principale, "ModificaToolStripMenuItem")
-            Dim ddt As Form = Carica(If(remota, "zModDDT", "ModDDT"))
-            Assert.AreEqual("Bianchi", Casella(ddt, "TextBox19").Text)
-            Assert.AreEqual(2, CType(Casella(ddt, "DataGridView1"), DataGridView).RowCount)
-            Scegli(ddt, "ComboBox8", 0)
-            Riga(ddt, "3", "Lenti", "20,00", "4")
-            Casella(ddt, "TextBox23").Text = "Sostituzione"
-            Clic(ddt, "Button6")
-            Assert.AreEqual({"IL DDT sarà emessa con i dati visualizzati.", "DDT modificato"}, messaggi.ToArray())
-        Finally
-            Esci(principale)
-        End Try
+        Prova(remota, Sub(principale, messaggi)
+                          Emesso(principale, messaggi, "DDT", remota)
+                          Dim ddt As Form = Rivedi(principale, "ModificaToolStripMenuItem", If(remota, "zModDDT", "ModDDT"), "Bianchi")
+                          Casella(ddt, "TextBox23").Text = "Sostituzione"
+                          Clic(ddt, "Button6")
+                          Assert.AreEqual({"IL DDT sarà emessa con i dati visualizzati.", "DDT modificato"}, messaggi.ToArray())
+                      End Sub, , DialogResult.No)
         Assert.AreEqual("Verdi|Luigi|Milano", Leggi(remota, "SELECT Cognome,Nome,Città FROM ClienteDDT"))
         Assert.AreEqual("Montatura|2" & vbLf & "Astuccio|1" & vbLf & "Lenti|3", Leggi(remota, "SELECT Descrizione,Quantità FROM ContenutoDDT ORDER BY ID"))
         Assert.AreEqual("Sostituzione", Leggi(remota, "SELECT CampoA2 FROM Table02"))
-        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
     End Sub
 
     <Test>
@@ -83,21 +67,12 @@ Public Class Documenti
     End Sub
 
     Private Shared Sub CancellaDDT(ByVal remota As Boolean)
-        Dim messaggi As New List(Of String)
-        Dim principale As Form = Inizia(messaggi, remota)
-        Try
-            Emetti(principale, "EmettiToolStripMenuItem", If(remota, "zInsDDT", "InsDDT"))
-            messaggi.Clear()
-            Premi(principale, "CancellaToolStripMenuItem")
-            Dim ddt As Form = Carica(If(remota, "zDelDDT", "DelDDT"))
-            Assert.AreEqual("Lenti Srl", Casella(ddt, "TextBox20").Text)
-            Clic(ddt, "Button6")
-            Assert.AreEqual({"Eliminare il DDT N°1 dell'anno " & Now.Year & " ?", "DDT eliminato"}, messaggi.ToArray())
-        Finally
-            Esci(principale)
-        End Try
+        Prova(remota, Sub(principale, messaggi)
+                          Emesso(principale, messaggi, "DDT", remota)
+                          Elimina(principale, "CancellaToolStripMenuItem", If(remota, "zDelDDT", "DelDDT"), "Bianchi")
+                          Assert.AreEqual({"Eliminare il DDT N°1 dell'anno " & Now.Year & " ?", "DDT eliminato"}, messaggi.ToArray())
+                      End Sub)
         Assert.AreEqual("0|0|0", Leggi(remota, "SELECT (SELECT count(*) FROM DDT),(SELECT count(*) FROM ContenutoDDT),(SELECT count(*) FROM Table02)"))
-        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
     End Sub
 
     <Test>
@@ -110,28 +85,22 @@ Public Class Documenti
         ListaDDT(True)
     End Sub
 
+    ' Genera Fattura fills the invoice form; that form's own start is its area's, so only the
+    ' list's lines of Error.log count.
     Private Shared Sub ListaDDT(ByVal remota As Boolean)
-        Dim messaggi As New List(Of String)
-        Dim principale As Form = Inizia(messaggi, remota)
-        Try
-            Emetti(principale, "EmettiToolStripMenuItem", If(remota, "zInsDDT", "InsDDT"))
-            messaggi.Clear()
-            Premi(principale, "ListaToolStripMenuItem")
-            Dim lista As Form = Modulo(If(remota, "zVisualDDT", "VisualDDT"))
-            Elenco(lista, "Bianchi Mario")
-            Clic(lista, "Button2")
-            Dim fattura As Form = Modulo(If(remota, "zInsFattura", "InsFattura"))
-            Assert.IsTrue(fattura.Visible)
-            Assert.AreEqual("Bianchi", Casella(fattura, "TextBox19").Text)
-            Dim righe As DataGridView = Casella(fattura, "DataGridView1")
-            Assert.AreEqual("Montatura|Astuccio", String.Join("|", righe.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells(3).Value)))
-            StringAssert.StartsWith("Dati trasportati da DDT a FATTURA.", messaggi.Last())
-        Finally
-            Esci(principale)
-        End Try
-        ' The invoice form's own start is its area's; the list logs nothing.
-        Dim registro As String = Path.Combine(Application.StartupPath, "Error.log")
-        Assert.IsFalse(File.Exists(registro) AndAlso File.ReadAllText(registro).Contains("in Form " & If(remota, "zVisualDDT", "VisualDDT") & " "), "Error.log")
+        Prova(remota, Sub(principale, messaggi)
+                          Emesso(principale, messaggi, "DDT", remota)
+                          Premi(principale, "ListaToolStripMenuItem")
+                          Dim lista As Form = Modulo(If(remota, "zVisualDDT", "VisualDDT"))
+                          Elenco(lista, "Bianchi Mario")
+                          Clic(lista, "Button2")
+                          Dim fattura As Form = Modulo(If(remota, "zInsFattura", "InsFattura"))
+                          Assert.IsTrue(fattura.Visible)
+                          Assert.AreEqual("Bianchi", Casella(fattura, "TextBox19").Text)
+                          Dim righe As DataGridView = Casella(fattura, "DataGridView1")
+                          Assert.AreEqual("Montatura|Astuccio", String.Join("|", righe.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells(3).Value)))
+                          StringAssert.StartsWith("Dati trasportati da DDT a FATTURA.", messaggi.Last())
+                      End Sub, If(remota, "zVisualDDT", "VisualDDT"), DialogResult.No)
     End Sub
 
     <Test>
@@ -146,42 +115,33 @@ Public Class Documenti
 
     Private Shared Sub NuovoPreventivo(ByVal remota As Boolean)
         Dim cartella As String = Stampante()
-        Dim messaggi As New List(Of String)
-        Dim principale As Form = Inizia(messaggi, remota)
-        Try
-            Dim preventivo As Form = Emetti(principale, "ToolStripMenuItem42", If(remota, "zInsPreventivo", "InsPreventivo"), "Rossi", "60")
-            Assert.AreEqual({"Preventivo emesso", "Si desidera stampare 2 copie del preventivo appena emesso?"}, messaggi.ToArray())
-            Assert.AreEqual("2", Casella(preventivo, "TextBox1").Text)
-        Finally
-            Esci(principale)
-        End Try
+        Prova(remota, Sub(principale, messaggi)
+                          Dim preventivo As Form = Documento(principale, "Preventivo", remota)
+                          Assert.AreEqual({"Preventivo emesso", "Si desidera stampare 2 copie del preventivo appena emesso?"}, messaggi.ToArray())
+                          Assert.AreEqual("2", Casella(preventivo, "TextBox1").Text)
+                      End Sub)
         Assert.AreEqual("1|" & Now.Year, Leggi(remota, "SELECT Numero,Anno FROM Preventivi"))
         Assert.AreEqual("Rossi|Anna", Leggi(remota, "SELECT Cognome,Nome FROM ClientePreventivo"))
         Assert.AreEqual("Montatura|2|50|22" & vbLf & "Astuccio|1|5|4", Leggi(remota, "SELECT Descrizione,Quantità,PrezzoUni,CAST(ROUND(AliquotaIVA*100) AS INTEGER) FROM ContenutoPreventivo ORDER BY ID"))
         Assert.GreaterOrEqual(Pdf(cartella, 2).Length, 2)
-        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
     End Sub
 
     ' IMMEDIATA emits the quote to the client typed in the boxes, not picked from the list.
     <Test>
     Public Sub NuovoPreventivoImmediatoAlClienteScrittoAMano()
-        Dim messaggi As New List(Of String)
-        Dim principale As Form = Inizia(messaggi, False)
-        Try
-            Premi(principale, "ToolStripMenuItem42")
-            Dim preventivo As Form = Modulo("InsPreventivo")
-            Casella(preventivo, "TextBox19").Text = "Gialli"
-            Casella(preventivo, "TextBox21").Text = "Marco"
-            Scegli(preventivo, "ComboBox4", 0)
-            Riga(preventivo, "1", "Occhiali", "80,00", "22")
-            Clic(preventivo, "Button2")
-            ' The notice of a client not in the register, then the usual ones.
-            Assert.AreEqual(3, messaggi.Count, String.Join(" / ", messaggi))
-            StringAssert.StartsWith("I Dati del Cliente sono stati rimossi dal DataBase!", messaggi(0))
-            Assert.AreEqual({"Preventivo emesso", "Si desidera stampare 2 copie del preventivo appena emesso?"}, messaggi.Skip(1).ToArray())
-        Finally
-            Esci(principale)
-        End Try
+        Prova(False, Sub(principale, messaggi)
+                         Premi(principale, "ToolStripMenuItem42")
+                         Dim preventivo As Form = Modulo("InsPreventivo")
+                         Casella(preventivo, "TextBox19").Text = "Gialli"
+                         Casella(preventivo, "TextBox21").Text = "Marco"
+                         Scegli(preventivo, "ComboBox4", 0)
+                         Riga(preventivo, "1", "Occhiali", "80,00", "22")
+                         Clic(preventivo, "Button2")
+                         ' The notice of a client not in the register, then the usual ones.
+                         Assert.AreEqual(3, messaggi.Count, String.Join(" / ", messaggi))
+                         StringAssert.StartsWith("I Dati del Cliente sono stati rimossi dal DataBase!", messaggi(0))
+                         Assert.AreEqual({"Preventivo emesso", "Si desidera stampare 2 copie del preventivo appena emesso?"}, messaggi.Skip(1).ToArray())
+                     End Sub)
         Assert.AreEqual("Gialli|Marco", Leggi(False, "SELECT Cognome,Nome FROM ClientePreventivo"))
         Assert.AreEqual("Occhiali|1", Leggi(False, "SELECT Descrizione,Quantità FROM ContenutoPreventivo"))
     End Sub
@@ -197,25 +157,13 @@ Public Class Documenti
     End Sub
 
     Private Shared Sub RevisionaPreventivo(ByVal remota As Boolean)
-        Dim messaggi As New List(Of String)
-        Dim principale As Form = Inizia(messaggi, remota)
-        Try
-            Emetti(principale, "ToolStripMenuItem42", If(remota, "zInsPreventivo", "InsPreventivo"), "Rossi", "60")
-            messaggi.Clear()
-            Premi(principale, "ToolStripMenuItem43")
-            Dim preventivo As Form = Carica(If(remota, "zModPreventivo", "ModPreventivo"))
-            Assert.AreEqual("Rossi", Casella(preventivo, "TextBox19").Text)
-            Assert.AreEqual(2, CType(Casella(preventivo, "DataGridView1"), DataGridView).RowCount)
-            Scegli(preventivo, "ComboBox8", 0)
-            Riga(preventivo, "3", "Lenti", "20,00", "22")
-            Clic(preventivo, "Button6")
-            Assert.AreEqual({"Il preventivo sarà emessa con i dati visualizzati del destinatario.", "Preventivo modificato"}, messaggi.ToArray())
-        Finally
-            Esci(principale)
-        End Try
+        Prova(remota, Sub(principale, messaggi)
+                          Emesso(principale, messaggi, "Preventivo", remota)
+                          Clic(Rivedi(principale, "ToolStripMenuItem43", If(remota, "zModPreventivo", "ModPreventivo"), "Rossi"), "Button6")
+                          Assert.AreEqual({"Il preventivo sarà emessa con i dati visualizzati del destinatario.", "Preventivo modificato"}, messaggi.ToArray())
+                      End Sub, , DialogResult.No)
         Assert.AreEqual("Neri|Paolo", Leggi(remota, "SELECT Cognome,Nome FROM ClientePreventivo"))
         Assert.AreEqual("Montatura|2" & vbLf & "Astuccio|1" & vbLf & "Lenti|3", Leggi(remota, "SELECT Descrizione,Quantità FROM ContenutoPreventivo ORDER BY ID"))
-        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
     End Sub
 
     <Test>
@@ -229,21 +177,12 @@ Public Class Documenti
     End Sub
 
     Private Shared Sub CancellaPreventivo(ByVal remota As Boolean)
-        Dim messaggi As New List(Of String)
-        Dim principale As Form = Inizia(messaggi, remota)
-        Try
-            Emetti(principale, "ToolStripMenuItem42", If(remota, "zInsPreventivo", "InsPreventivo"), "Rossi", "60")
-            messaggi.Clear()
-            Premi(principale, "ToolStripMenuItem44")
-            Dim preventivo As Form = Carica(If(remota, "zDelPreventivo", "DelPreventivo"))
-            Assert.AreEqual("Rossi", Casella(preventivo, "TextBox19").Text)
-            Clic(preventivo, "Button6")
-            Assert.AreEqual({"Eliminare il preventivo N°1 dell'anno " & Now.Year & " ?", "Preventivo eliminato"}, messaggi.ToArray())
-        Finally
-            Esci(principale)
-        End Try
+        Prova(remota, Sub(principale, messaggi)
+                          Emesso(principale, messaggi, "Preventivo", remota)
+                          Elimina(principale, "ToolStripMenuItem44", If(remota, "zDelPreventivo", "DelPreventivo"), "Rossi")
+                          Assert.AreEqual({"Eliminare il preventivo N°1 dell'anno " & Now.Year & " ?", "Preventivo eliminato"}, messaggi.ToArray())
+                      End Sub)
         Assert.AreEqual("0|0", Leggi(remota, "SELECT (SELECT count(*) FROM Preventivi),(SELECT count(*) FROM ContenutoPreventivo)"))
-        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
     End Sub
 
     <Test>
@@ -257,19 +196,12 @@ Public Class Documenti
     End Sub
 
     Private Shared Sub ListaPreventivi(ByVal remota As Boolean)
-        Dim messaggi As New List(Of String)
-        Dim principale As Form = Inizia(messaggi, remota)
-        Try
-            Emetti(principale, "ToolStripMenuItem42", If(remota, "zInsPreventivo", "InsPreventivo"), "Rossi", "60")
-            messaggi.Clear()
-            Premi(principale, "ToolStripMenuItem45")
-            Dim lista As Form = Modulo(If(remota, "zVisualPreventivo", "VisualPreventivo"))
-            Elenco(lista, "Rossi Anna")
-            Assert.IsEmpty(messaggi)
-        Finally
-            Esci(principale)
-        End Try
-        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+        Prova(remota, Sub(principale, messaggi)
+                          Emesso(principale, messaggi, "Preventivo", remota)
+                          Premi(principale, "ToolStripMenuItem45")
+                          Elenco(Modulo(If(remota, "zVisualPreventivo", "VisualPreventivo")), "Rossi Anna")
+                          Assert.IsEmpty(messaggi)
+                      End Sub, , DialogResult.No)
     End Sub
 
     <Test>
@@ -284,21 +216,16 @@ Public Class Documenti
 
     Private Shared Sub NuovaOrdinazione(ByVal remota As Boolean)
         Dim cartella As String = Stampante()
-        Dim messaggi As New List(Of String)
-        Dim principale As Form = Inizia(messaggi, remota)
-        Try
-            Dim ordine As Form = Emetti(principale, "NuovaOrdinazioneToolStripMenuItem", If(remota, "zInsOrdinazione", "InsOrdinazione"), nota:="60", confermata:=True)
-            Assert.AreEqual({"Ordinazione salvata", "Si desidera stampare 2 copie dell'ordinazione appena emessa?"}, messaggi.ToArray())
-            Assert.AreEqual("2", Casella(ordine, "TextBox1").Text)
-        Finally
-            Esci(principale)
-        End Try
+        Prova(remota, Sub(principale, messaggi)
+                          Dim ordine As Form = Documento(principale, "Ordinazione", remota)
+                          Assert.AreEqual({"Ordinazione salvata", "Si desidera stampare 2 copie dell'ordinazione appena emessa?"}, messaggi.ToArray())
+                          Assert.AreEqual("2", Casella(ordine, "TextBox1").Text)
+                      End Sub)
         Assert.AreEqual("1|" & Now.Year & "|60|SI", Leggi(remota, "SELECT Numero,Anno,Validita,Confermato FROM Ordinazioni"))
         Assert.AreEqual("Lenti Srl|Bianchi|Mario", Leggi(remota, "SELECT RagSociale,Cognome,Nome FROM ClienteOrdinazione"))
         Assert.AreEqual("Montatura|2" & vbLf & "Astuccio|1", Leggi(remota, "SELECT Descrizione,Quantità FROM ContenutoOrdinazione ORDER BY ID"))
         Assert.AreEqual("Montatura|2|NO" & vbLf & "Astuccio|1|NO", Leggi(remota, "SELECT Descrizione,Qta,Consegnata FROM MerceOrdinata ORDER BY ID"))
         Assert.GreaterOrEqual(Pdf(cartella, 2).Length, 2)
-        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
     End Sub
 
     <Test>
@@ -312,27 +239,16 @@ Public Class Documenti
     End Sub
 
     Private Shared Sub RevisionaOrdinazione(ByVal remota As Boolean)
-        Dim messaggi As New List(Of String)
-        Dim principale As Form = Inizia(messaggi, remota)
-        Try
-            Emetti(principale, "NuovaOrdinazioneToolStripMenuItem", If(remota, "zInsOrdinazione", "InsOrdinazione"), nota:="60", confermata:=True)
-            messaggi.Clear()
-            Premi(principale, "ToolStripMenuItem58")
-            Dim ordine As Form = Carica(If(remota, "zRevOrdinazione", "RevOrdinazione"))
-            Assert.AreEqual("Bianchi", Casella(ordine, "TextBox19").Text)
-            Assert.IsTrue(CType(Casella(ordine, "CheckBox4"), CheckBox).Checked)
-            Assert.AreEqual(2, CType(Casella(ordine, "DataGridView1"), DataGridView).RowCount)
-            Scegli(ordine, "ComboBox8", 0)
-            Riga(ordine, "3", "Lenti", "20,00", "22")
-            Clic(ordine, "Button6")
-            Assert.AreEqual({"L'Ordinazione sarà emessa con i dati visualizzati del destinatario.", "Ordinazione modificata"}, messaggi.ToArray())
-        Finally
-            Esci(principale)
-        End Try
+        Prova(remota, Sub(principale, messaggi)
+                          Emesso(principale, messaggi, "Ordinazione", remota)
+                          Dim ordine As Form = Rivedi(principale, "ToolStripMenuItem58", If(remota, "zRevOrdinazione", "RevOrdinazione"), "Bianchi")
+                          Assert.IsTrue(CType(Casella(ordine, "CheckBox4"), CheckBox).Checked)
+                          Clic(ordine, "Button6")
+                          Assert.AreEqual({"L'Ordinazione sarà emessa con i dati visualizzati del destinatario.", "Ordinazione modificata"}, messaggi.ToArray())
+                      End Sub, , DialogResult.No)
         Assert.AreEqual("Verdi|Luigi", Leggi(remota, "SELECT Cognome,Nome FROM ClienteOrdinazione"))
         Assert.AreEqual("Montatura|2" & vbLf & "Astuccio|1" & vbLf & "Lenti|3", Leggi(remota, "SELECT Descrizione,Quantità FROM ContenutoOrdinazione ORDER BY ID"))
         Assert.AreEqual("Montatura|2" & vbLf & "Astuccio|1" & vbLf & "Lenti|3", Leggi(remota, "SELECT Descrizione,Qta FROM MerceOrdinata ORDER BY ID"))
-        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
     End Sub
 
     <Test>
@@ -346,21 +262,12 @@ Public Class Documenti
     End Sub
 
     Private Shared Sub CancellaOrdinazione(ByVal remota As Boolean)
-        Dim messaggi As New List(Of String)
-        Dim principale As Form = Inizia(messaggi, remota)
-        Try
-            Emetti(principale, "NuovaOrdinazioneToolStripMenuItem", If(remota, "zInsOrdinazione", "InsOrdinazione"), nota:="60")
-            messaggi.Clear()
-            Premi(principale, "ToolStripMenuItem59")
-            Dim ordine As Form = Carica(If(remota, "zDelOrdinazione", "DelOrdinazione"))
-            Assert.AreEqual("Bianchi", Casella(ordine, "TextBox19").Text)
-            Clic(ordine, "Button6")
-            Assert.AreEqual({"Eliminare l'ordinazione N°1 dell'anno " & Now.Year & " ?", "Ordinazione eliminata"}, messaggi.ToArray())
-        Finally
-            Esci(principale)
-        End Try
+        Prova(remota, Sub(principale, messaggi)
+                          Emesso(principale, messaggi, "Ordinazione", remota)
+                          Elimina(principale, "ToolStripMenuItem59", If(remota, "zDelOrdinazione", "DelOrdinazione"), "Bianchi")
+                          Assert.AreEqual({"Eliminare l'ordinazione N°1 dell'anno " & Now.Year & " ?", "Ordinazione eliminata"}, messaggi.ToArray())
+                      End Sub)
         Assert.AreEqual("0|0", Leggi(remota, "SELECT (SELECT count(*) FROM Ordinazioni),(SELECT count(*) FROM ContenutoOrdinazione)"))
-        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
     End Sub
 
     <Test>
@@ -380,52 +287,43 @@ Public Class Documenti
         If Directory.Exists(posta) Then Directory.Delete(posta, True)
         Dim smtp As Process = Process.Start(New ProcessStartInfo("mono", """" & Path.Combine(Application.StartupPath, "Smtp.exe") & """ 25 """ & posta & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
         smtp.StandardOutput.ReadLine() ' listening
-        Dim messaggi As New List(Of String)
-        Dim principale As Form = Inizia(messaggi, remota)
         Try
-            Leggi(remota, "INSERT INTO SMTP (ID,SMTP) VALUES (0,'127.0.0.1'); INSERT INTO DatiMail (ID,Mail,Mittente) VALUES (0,'negozio@ottica.example','Ottica Prova');")
-            Emetti(principale, "NuovaOrdinazioneToolStripMenuItem", If(remota, "zInsOrdinazione", "InsOrdinazione"), nota:="60", confermata:=True)
-            messaggi.Clear()
-            Premi(principale, "ToolStripMenuItem60")
-            Dim lista As Form = Modulo(If(remota, "zVisualOrdinazione", "VisualOrdinazione"))
-            Elenco(lista, "Bianchi Mario")
-            Assert.IsTrue(CType(Casella(lista, "CheckBox4"), CheckBox).Checked)
-            Dim fornitori As ComboBox = Casella(lista, "ComboBox11")
-            Scegli(lista, "ComboBox11", fornitori.Items.IndexOf("Lenti Srl"))
-            Clic(lista, "Button19")
-            Dim mail As Form = Modulo(If(remota, "zScriviMail2", "ScriviMail2"))
-            Assert.AreEqual("ordini@lenti.example", Casella(mail, "TextBox4").Text)
-            Casella(mail, "TextBox6").Text = "Ordine 1"
-            Clic(mail, "Button1")
-            AttendiLavoro(Casella(mail, "BackgroundWorker1"), 300)
+            Prova(remota, Sub(principale, messaggi)
+                              Leggi(remota, "INSERT INTO SMTP (ID,SMTP) VALUES (0,'127.0.0.1'); INSERT INTO DatiMail (ID,Mail,Mittente) VALUES (0,'negozio@ottica.example','Ottica Prova');")
+                              Emesso(principale, messaggi, "Ordinazione", remota)
+                              Premi(principale, "ToolStripMenuItem60")
+                              Dim lista As Form = Modulo(If(remota, "zVisualOrdinazione", "VisualOrdinazione"))
+                              Elenco(lista, "Bianchi Mario")
+                              Assert.IsTrue(CType(Casella(lista, "CheckBox4"), CheckBox).Checked)
+                              Scegli(lista, "ComboBox11", CType(Casella(lista, "ComboBox11"), ComboBox).Items.IndexOf("Lenti Srl"))
+                              Clic(lista, "Button19")
+                              Dim mail As Form = Modulo(If(remota, "zScriviMail2", "ScriviMail2"))
+                              Assert.AreEqual("ordini@lenti.example", Casella(mail, "TextBox4").Text)
+                              Casella(mail, "TextBox6").Text = "Ordine 1"
+                              Clic(mail, "Button1")
+                              AttendiLavoro(Casella(mail, "BackgroundWorker1"), 300)
+                          End Sub, If(remota, "zVisualOrdinazione", "VisualOrdinazione"), DialogResult.No)
         Finally
-            Esci(principale)
             smtp.Kill()
         End Try
         Dim eml As String() = Directory.GetFiles(posta, "*.eml")
-        Assert.AreEqual(1, eml.Length, String.Join(" / ", messaggi))
+        Assert.AreEqual(1, eml.Length)
         StringAssert.Contains("To: ordini@lenti.example", File.ReadAllText(eml(0)))
         StringAssert.Contains("Subject: Ordine 1", File.ReadAllText(eml(0)))
-        Dim registro As String = Path.Combine(Application.StartupPath, "Error.log")
-        Assert.IsFalse(File.Exists(registro) AndAlso File.ReadAllText(registro).Contains("in Form " & If(remota, "zVisualOrdinazione", "VisualOrdinazione") & " "), "Error.log")
     End Sub
 
     <Test>
     Public Sub ListaOrdinazioniMostraUnOrdineSenzaRighe()
-        Dim messaggi As New List(Of String)
-        Dim principale As Form = Inizia(messaggi, False)
-        Try
-            Sqlite("Database.mdb", "INSERT INTO Ordinazioni (Numero,Giorno,Mese,Anno,Pagamento,Validita,Confermato,Consegnata,GiorniConsegna) VALUES (1,1,1," & Now.Year & ",'Contanti','60','NO',0,0);" &
-                   "INSERT INTO ClienteOrdinazione (Fattura,RagSociale,Cognome,Nome,Intestazione) VALUES (1,'Lenti Srl','Bianchi','Mario','CN');")
-            Premi(principale, "ToolStripMenuItem60")
-            Dim lista As Form = Modulo("VisualOrdinazione")
-            Clicca(Casella(lista, "DataGridView4"), 0)
-            Assert.AreEqual("Bianchi", Casella(lista, "TextBox19").Text)
-            Assert.AreEqual(0, CType(Casella(lista, "DataGridView1"), DataGridView).RowCount)
-            Assert.IsEmpty(messaggi)
-        Finally
-            Esci(principale)
-        End Try
+        Prova(False, Sub(principale, messaggi)
+                         Sqlite("Database.mdb", "INSERT INTO Ordinazioni (Numero,Giorno,Mese,Anno,Pagamento,Validita,Confermato,Consegnata,GiorniConsegna) VALUES (1,1,1," & Now.Year & ",'Contanti','60','NO',0,0);" &
+                                "INSERT INTO ClienteOrdinazione (Fattura,RagSociale,Cognome,Nome,Intestazione) VALUES (1,'Lenti Srl','Bianchi','Mario','CN');")
+                         Premi(principale, "ToolStripMenuItem60")
+                         Dim lista As Form = Modulo("VisualOrdinazione")
+                         Clicca(Casella(lista, "DataGridView4"), 0)
+                         Assert.AreEqual("Bianchi", Casella(lista, "TextBox19").Text)
+                         Assert.AreEqual(0, CType(Casella(lista, "DataGridView1"), DataGridView).RowCount)
+                         Assert.IsEmpty(messaggi)
+                     End Sub)
     End Sub
 
     <Test>
@@ -439,32 +337,84 @@ Public Class Documenti
     End Sub
 
     Private Shared Sub MerceOrdinata(ByVal remota As Boolean)
+        Prova(remota, Sub(principale, messaggi)
+                          Emesso(principale, messaggi, "Ordinazione", remota)
+                          Premi(principale, "MerceOrdinataToolStripMenuItem")
+                          Dim merce As Form = Modulo(If(remota, "zMerceOrdinata", "MerceOrdinata"))
+                          Dim griglia As DataGridView = Casella(merce, "DataGridView1")
+                          Dim righe As Func(Of String) = Function() String.Join(vbLf, griglia.Rows.Cast(Of DataGridViewRow).Select(Function(r) String.Join("|", r.Cells.Cast(Of DataGridViewCell).Select(Function(c) c.Value))))
+                          Dim ordine As String = "1/" & Now.Year & "|Lenti Srl|"
+                          Dim giorni As String = "|" & Now.ToString("dd/MM/yyyy") & "|" & Now.ToString("dd/MM/yyyy") & "|"
+                          Assert.AreEqual(ordine & "Montatura|2" & giorni & "NO" & vbLf & ordine & "Astuccio|1" & giorni & "NO", righe())
+                          griglia.CurrentCell = griglia.Rows(1).Cells(0)
+                          Clic(merce, "Button1")
+                          Assert.AreEqual(ordine & "Montatura|2" & giorni & "NO" & vbLf & ordine & "Astuccio|1" & giorni & "SI", righe())
+                          Assert.IsEmpty(messaggi)
+                      End Sub, , DialogResult.No)
+        Assert.AreEqual("Montatura|NO" & vbLf & "Astuccio|SI", Leggi(remota, "SELECT Descrizione,Consegnata FROM MerceOrdinata ORDER BY ID"))
+    End Sub
+
+    ' The program started on the storage (Inizia) with its questions answered domanda, lavoro
+    ' done on it, the program closed; no error is logged meanwhile (none of the form solo, where
+    ' it is given).
+    Private Shared Sub Prova(ByVal remota As Boolean, ByVal lavoro As Action(Of Form, List(Of String)), Optional ByVal solo As String = Nothing, Optional ByVal domanda As DialogResult = DialogResult.Yes)
         Dim messaggi As New List(Of String)
-        Dim principale As Form = Inizia(messaggi, remota)
+        Dim principale As Form = Inizia(messaggi, remota, domanda)
         Try
-            Emetti(principale, "NuovaOrdinazioneToolStripMenuItem", If(remota, "zInsOrdinazione", "InsOrdinazione"), nota:="60", confermata:=True)
-            messaggi.Clear()
-            Premi(principale, "MerceOrdinataToolStripMenuItem")
-            Dim merce As Form = Modulo(If(remota, "zMerceOrdinata", "MerceOrdinata"))
-            Dim griglia As DataGridView = Casella(merce, "DataGridView1")
-            Dim oggi As String = Now.ToString("dd/MM/yyyy")
-            Dim righe As Func(Of String) = Function() String.Join(vbLf, griglia.Rows.Cast(Of DataGridViewRow).Select(Function(r) String.Join("|", r.Cells.Cast(Of DataGridViewCell).Select(Function(c) c.Value))))
-            Assert.AreEqual(String.Join(vbLf, {"1/" & Now.Year & "|Lenti Srl|Montatura|2|" & oggi & "|" & oggi & "|NO", "1/" & Now.Year & "|Lenti Srl|Astuccio|1|" & oggi & "|" & oggi & "|NO"}), righe())
-            griglia.CurrentCell = griglia.Rows(1).Cells(0)
-            Clic(merce, "Button1")
-            StringAssert.EndsWith("|Montatura|2|" & oggi & "|" & oggi & "|NO" & vbLf & "1/" & Now.Year & "|Lenti Srl|Astuccio|1|" & oggi & "|" & oggi & "|SI", righe())
-            Assert.IsEmpty(messaggi)
+            lavoro(principale, messaggi)
         Finally
             Esci(principale)
         End Try
-        Assert.AreEqual("Montatura|NO" & vbLf & "Astuccio|SI", Leggi(remota, "SELECT Descrizione,Consegnata FROM MerceOrdinata ORDER BY ID"))
-        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+        Dim registro As String = Path.Combine(Application.StartupPath, "Error.log")
+        Assert.IsFalse(File.Exists(registro) AndAlso (solo Is Nothing OrElse File.ReadAllText(registro).Contains("in Form " & solo & " ")), "Error.log")
+    End Sub
+
+    ' A document of the kind tipo (DDT, Preventivo, Ordinazione) emitted from its menu item, as
+    ' Emetti emits it: a DDT to supplier Bianchi for a repair, a quote to client Rossi and an
+    ' order to supplier Bianchi, each valid 60 days, the order confirmed.
+    Private Shared Function Documento(ByVal principale As Form, ByVal tipo As String, ByVal remota As Boolean) As Form
+        Select Case tipo
+            Case "DDT"
+                Return Emetti(principale, "EmettiToolStripMenuItem", If(remota, "zInsDDT", "InsDDT"))
+            Case "Preventivo"
+                Return Emetti(principale, "ToolStripMenuItem42", If(remota, "zInsPreventivo", "InsPreventivo"), "Rossi", "60")
+            Case Else
+                Return Emetti(principale, "NuovaOrdinazioneToolStripMenuItem", If(remota, "zInsOrdinazione", "InsOrdinazione"), nota:="60", confermata:=True)
+        End Select
+    End Function
+
+    ' The document of Documento emitted, and the messages it showed dropped.
+    Private Shared Sub Emesso(ByVal principale As Form, ByVal messaggi As List(Of String), ByVal tipo As String, ByVal remota As Boolean)
+        Documento(principale, tipo, remota)
+        messaggi.Clear()
+    End Sub
+
+    ' The revision form of the menu item voce on the document just emitted (its surname cognome,
+    ' its two rows), with the first name of the list picked instead and one more row (3 Lenti at
+    ' 20,00 and 22%), not yet saved.
+    Private Shared Function Rivedi(ByVal principale As Form, ByVal voce As String, ByVal nome As String, ByVal cognome As String) As Form
+        Premi(principale, voce)
+        Dim documento As Form = Carica(nome)
+        Assert.AreEqual(cognome, Casella(documento, "TextBox19").Text)
+        Assert.AreEqual(2, CType(Casella(documento, "DataGridView1"), DataGridView).RowCount)
+        Scegli(documento, "ComboBox8", 0)
+        Riga(documento, "3", "Lenti", "20,00", "22")
+        Return documento
+    End Function
+
+    ' The document just emitted (its surname cognome) deleted through the form of the menu item
+    ' voce, the question answered Yes.
+    Private Shared Sub Elimina(ByVal principale As Form, ByVal voce As String, ByVal nome As String, ByVal cognome As String)
+        Premi(principale, voce)
+        Dim documento As Form = Carica(nome)
+        Assert.AreEqual(cognome, Casella(documento, "TextBox19").Text)
+        Clic(documento, "Button6")
     End Sub
 
     ' The program started and logged in (Accedi), switched to MariaDB where remota, with the data of
     ' Anagrafiche on the storage in use; the messages shown so far are dropped.
-    Private Shared Function Inizia(ByVal messaggi As List(Of String), ByVal remota As Boolean) As Form
-        Dim principale As Form = Accedi(messaggi)
+    Private Shared Function Inizia(ByVal messaggi As List(Of String), ByVal remota As Boolean, ByVal domanda As DialogResult) As Form
+        Dim principale As Form = Accedi(messaggi, domanda)
         If remota Then PassaAMySql(principale)
         Anagrafiche(remota)
         messaggi.Clear()
@@ -482,8 +432,8 @@ Public Class Documenti
     End Function
 
     ' A document emitted through the Ins form that the menu item voce opens: the second name of its
-    ' list (whose surname is cognome), the first payment, two rows (2 Montatura at 50,00 and 22%, 1 Astuccio at 5,00 and
-    ' 4%, where the form shows the VAT), the note (a DDT's reason, the validity in days of a quote
+    ' list (whose surname is cognome), the first payment, two rows (2 Montatura at 50,00 and 22%,
+    ' 1 Astuccio at 5,00 and 4%, where the form shows the VAT), the note (a DDT's reason, the validity in days of a quote
     ' or an order), an order confirmed where confermata, then EMETTI (Button6). The form is returned.
     Private Shared Function Emetti(ByVal principale As Form, ByVal voce As String, ByVal nome As String, Optional ByVal cognome As String = "Bianchi", Optional ByVal nota As String = "Riparazione", Optional ByVal confermata As Boolean = False) As Form
         Premi(principale, voce)
