@@ -240,6 +240,112 @@ Public Class FatturePA
         Next
     End Sub
 
+    ' The quick 1.2 e-invoice (Fatturazione Elett. Rapida v1.2): the customer of the issued
+    ' invoice picked from the Anagrafica, its two rows added, the document saved, its XML written
+    ' (and archived under FattureElettroniche); the list of the PA documents shows it and loads it
+    ' back.
+    <Test>
+    Public Sub FatturePAFastSalvaEGeneraLXMLv12()
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        FatturaEmessa()
+        Dim xml As String = Path.Combine(Application.StartupPath, "IT01234567890_00001.xml")
+        File.Delete(xml)
+        Dim archivio As String = Path.Combine(Application.StartupPath, "FattureElettroniche")
+        If Directory.Exists(archivio) Then Directory.Delete(archivio, True)
+        Dim dialoghi As Timer = RispondiDialoghi(Nothing)
+        Try
+            Premi(principale, "FatturazioneElettRapidaV12ToolStripMenuItem")
+            Dim fast As Form = Modulo("FatturePAFast")
+            Attendi(Function() fast.Visible)
+            Assert.IsTrue(CType(Casella(fast, "RadioButton1"), RadioButton).Checked, "PA")
+            Dim clienti As ComboBox = Casella(fast, "ComboBox2")
+            clienti.SelectedIndex = clienti.FindString("Comune di Roma")
+            Assert.AreEqual("Comune di Roma", Casella(fast, "TextBox54").Text)
+            For Each riga As String() In {New String() {"Montatura Aurora", "1,00", "100,00"}, New String() {"Lenti progressive", "2,00", "150,00"}}
+                Casella(fast, "TextBox156").Text = riga(0)
+                Casella(fast, "TextBox157").Text = riga(1)
+                Casella(fast, "TextBox158").Text = "PZ"
+                CType(Casella(fast, "CheckBox1"), CheckBox).Checked = False
+                CType(Casella(fast, "ComboBox4"), ComboBox).SelectedItem = "22"
+                Casella(fast, "TextBox5").Text = riga(2)
+                Clicca(fast, "Button5") ' Inserisci Riga
+            Next
+            messaggi.Clear()
+            Clicca(fast, "Button51") ' SALVA DOCUMENTO, then the XML, then a new document
+            Assert.AreEqual({"Salvare il documento N°:0001, Anno:" & Date.Today.Year & "?", "Documento Salvato.", "Generare il file XML?", "File IT01234567890_00001.xml Generato.", "Passare ad un nuovo documento?"}, messaggi.ToArray())
+            Clicca(fast, "Button3") ' the list of the PA documents
+            Dim elenco As DataGridView = Casella(fast, "DataGridView4")
+            Assert.AreEqual(1, elenco.RowCount)
+            Assert.AreEqual("1/PA|Comune di Roma", elenco.Item(4, 0).Value & "|" & elenco.Item(6, 0).Value)
+            ' The saved document loaded back from the list (double click, answered Yes).
+            elenco.CurrentCell = elenco.Item(1, 0)
+            GetType(DataGridView).GetMethod("OnCellDoubleClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(elenco, New Object() {New DataGridViewCellEventArgs(1, 0)})
+            Dim righe As DataGridView = Casella(fast, "DataGridView1")
+            Assert.AreEqual("Montatura Aurora|Lenti progressive|Comune di Roma", righe.Item(3, 0).Value & "|" & righe.Item(3, 1).Value & "|" & Casella(fast, "TextBox54").Text)
+        Finally
+            dialoghi.Stop()
+            Esci(principale)
+        End Try
+
+        Assert.AreEqual("1|PA|IT01234567890_00001.xml", Sqlite("Database.mdb", "SELECT Numero,Numerazione,NomeFile FROM FattureElettronichePA12"))
+        Assert.AreEqual("Montatura Aurora|1,00|100,00|Lenti progressive|2,00|300,00", Sqlite("Database.mdb", "SELECT group_concat(Descrizione||'|'||Qta||'|'||PrezzoTotale,'|') FROM FattureElettronichePA12CorpoSalvaDatiBeniServiziDL"))
+        Assert.AreEqual("UFABCD|protocollo@pec.comune.roma.it", Sqlite("Database.mdb", "SELECT CodiceDestinatario,PEC FROM FattureElettronichePA12IntestazioneSalvaDT"))
+        Dim documento As New Xml.XmlDocument()
+        documento.Load(xml)
+        For Each atteso As String In {"<FormatoTrasmissione>FPA12</FormatoTrasmissione><CodiceDestinatario>UFABCD</CodiceDestinatario>", "<Denominazione>Comune di Roma</Denominazione>",
+                                      "<Descrizione>Montatura Aurora</Descrizione>", "<Descrizione>Lenti progressive</Descrizione>", "<PrezzoTotale>300.00</PrezzoTotale>",
+                                      "<ImponibileImporto>400.00</ImponibileImporto><Imposta>88.00</Imposta>"}
+            StringAssert.Contains(atteso, documento.OuterXml)
+        Next
+        Assert.AreEqual(File.ReadAllText(xml), File.ReadAllText(Path.Combine(archivio, Date.Today.Year.ToString(), Date.Today.ToString("MM"), "IT01234567890_00001.xml")))
+    End Sub
+
+    ' The 1.2 e-invoices of issued invoices: in Fatture Elettroniche PA v1.2 the invoice issued to the
+    ' Comune becomes a PA e-invoice, in Fatture Elettroniche PR v1.2 one issued to a private
+    ' customer becomes a private one; the quick composer saves each and writes its XML.
+    <Test>
+    Public Sub FatturePA12EPR12FannoLeFattureElettronicheDelleFattureEmesse()
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        FatturaEmessa()
+        Dim oggi As Date = Date.Today
+        Sqlite("Database.mdb", "INSERT INTO Fatture (Numero,Giorno,Mese,Anno,Pagamento,ST,SIN,SIM,ARTIVA,Numerazione,IPC,MarchioCE) VALUES (2," & oggi.Day & "," & oggi.Month & "," & oggi.Year & ",'Contanti','0','0','0','',' ',0,'NO');" &
+               "INSERT INTO ClienteFattura (Fattura,RagSociale,Cognome,Nome,Via,N,CAP,Città,Piva,CF,Stato,Provincia,Intestazione) SELECT max(ID),'','Rossi','Mario','Via Po','3','00198','Roma','','RSSMRA70A01H501U','Italia','RM','CN' FROM Fatture;" &
+               "INSERT INTO ContenutoFattura (Fattura,Descrizione,Un,Quantità,PrezzoUni,AliquotaIVA,Sconto,CODICE,Prez3) SELECT max(ID),'Occhiali da sole','PZ',1,80,0.22,0,'S01',80 FROM Fatture;")
+        For Each nome As String In {"IT01234567890_00001.xml", "IT01234567890_00002.xml"}
+            File.Delete(Path.Combine(Application.StartupPath, nome))
+        Next
+        Dim dialoghi As Timer = RispondiDialoghi(Nothing)
+        Try
+            For Each voce As String() In {New String() {"FattureElettronichePAToolStripMenuItem", "FatturePA12", "1"}, New String() {"FattureElettronichePRToolStripMenuItem", "FatturePR12", "2"}}
+                Premi(principale, voce(0))
+                Dim elenco As Form = Modulo(voce(1))
+                Attendi(Function() elenco.Visible)
+                Dim fatture As DataGridView = Casella(elenco, "DataGridView1")
+                Assert.AreEqual(2, fatture.RowCount, voce(1))
+                fatture.CurrentCell = fatture.Item(1, CInt(voce(2)) - 1)
+                Clicca(elenco, "Button1") ' CREA FATTURA ELETTRONICA v1.2
+                Dim fast As Form = Modulo("FatturePAFast")
+                Clicca(fast, "Button51") ' SALVA DOCUMENTO, the XML, a new document
+            Next
+        Finally
+            dialoghi.Stop()
+            Esci(principale)
+        End Try
+
+        Assert.AreEqual("1|Comune di Roma", Sqlite("Database.mdb", "SELECT FattureElettronichePA12.Numero,DenominazioneCC FROM FattureElettronichePA12 INNER JOIN FattureElettronichePA12IntestazioneSalvaCC ON FattureElettronichePA12.ID=IDFattura"))
+        Assert.AreEqual("2|Rossi Mario|RSSMRA70A01H501U", Sqlite("Database.mdb", "SELECT FattureElettronichePR12.Numero,DenominazioneCC,CodiceFiscaleCC FROM FattureElettronichePR12 INNER JOIN FattureElettronichePR12IntestazioneSalvaCC ON FattureElettronichePR12.ID=IDFattura"))
+        Dim pa As String = File.ReadAllText(Path.Combine(Application.StartupPath, "IT01234567890_00001.xml"))
+        Dim pr As String = File.ReadAllText(Path.Combine(Application.StartupPath, "IT01234567890_00002.xml"))
+        For Each atteso As String In {"FPA12", "<Denominazione>Comune di Roma</Denominazione>", "<Descrizione>Montatura Aurora</Descrizione>", "<Descrizione>Lenti progressive</Descrizione>", "<ImponibileImporto>400.00</ImponibileImporto>"}
+            StringAssert.Contains(atteso, pa)
+        Next
+        For Each atteso As String In {"FPR12", "<CodiceDestinatario>0000000</CodiceDestinatario>", "<Denominazione>Rossi Mario</Denominazione>", "<Descrizione>Occhiali da sole</Descrizione>", "<ImponibileImporto>80.00</ImponibileImporto>"}
+            StringAssert.Contains(atteso, pr)
+        Next
+    End Sub
+
     ' The issued invoice composed as an e-invoice, as a user copies it into FatturePA: document 1
     ' of this year with one invoice, the transmission and seller data, the customer picked from
     ' the Anagrafica, the general data and the two rows with their VAT summary.
@@ -256,7 +362,8 @@ Public Class FatturePA
         CType(Casella(fpa, "ComboBox61"), ComboBox).SelectedIndex = 0
         Casella(fpa, "ComboBox3").Text = "IT"
         ' The customer of the issued invoice, picked from the Anagrafica.
-        CType(Casella(fpa, "ComboBox68"), ComboBox).SelectedIndex = 0
+        Dim clienti As ComboBox = Casella(fpa, "ComboBox68")
+        clienti.SelectedIndex = clienti.FindString("Comune di Roma")
         Casella(fpa, "ComboBox7").Text = "IT"
         Casella(fpa, "ComboBox8").Text = "IT"
         ' General data: an invoice in euro of the issued invoice's date.
@@ -282,13 +389,14 @@ Public Class FatturePA
     ' The shop's data, a customer, and invoice 1 issued to it with two rows, as InsFattura writes them.
     Private Sub FatturaEmessa()
         Dim oggi As Date = Date.Today
-        Sqlite("Database.mdb", "INSERT INTO DatiFatture (ID,Nome,Via,N,CAP,Citta,Stato,Piva,CF) VALUES (0,'Ottica Aurora Srl','Via Roma','10','00100','Roma (RM)','Italia','01234567890','01234567890');" &
-               "INSERT INTO Anagrafica (RagioneSociale,Cognome,Nome,CodiceFiscale,Piva,ResVia,ResN,ResCap,ResCitta,ResProvincia,ResStato) VALUES ('Comune di Roma','','','','02438750586','Via del Campidoglio','1','00186','Roma','RM','Italia');" &
+        Sqlite("Database.mdb", "INSERT INTO DatiFatture (ID,Nome,Via,N,CAP,Citta,Stato,Piva,CF,Reg,Logo,Telefono,Provincia,Comune,REAUfficio,REANumero,REAStatoLiquidazione,ProgressivoInvio) VALUES (0,'Ottica Aurora Srl','Via Roma','10','00100','Roma (RM)','Italia','01234567890','01234567890','','','0612345','RM','Roma','','','LS','');" &
+               "INSERT INTO Anagrafica (RagioneSociale,Cognome,Nome,CodiceFiscale,Piva,ResVia,ResN,ResCap,ResCitta,ResProvincia,ResStato,DomVia,DomN,DomCap,DomCitta,DomProvincia,DomStato,Fax1,Mail1) VALUES ('Comune di Roma','','','','02438750586','Via del Campidoglio','1','00186','Roma','RM','Italia','Via del Campidoglio','1','00186','Roma','RM','Italia','UFABCD','protocollo@pec.comune.roma.it');" &
+               "INSERT INTO Anagrafica (RagioneSociale,Cognome,Nome,CodiceFiscale,ResVia,ResN,ResCap,ResCitta,ResProvincia,ResStato) VALUES ('','Rossi','Mario','RSSMRA70A01H501U','Via Po','3','00198','Roma','RM','Italia');" &
                "INSERT INTO Fatture (Numero,Giorno,Mese,Anno,Pagamento,ST,SIN,SIM,ARTIVA,Numerazione,IPC,MarchioCE) VALUES (1," & oggi.Day & "," & oggi.Month & "," & oggi.Year & ",'Contanti','0','0','0','',' ',0,'NO');" &
                "INSERT INTO IntestazioneFattura (Fattura,Nome,Via,N,CAP,Citta,Stato,Piva,CF) SELECT max(ID),'Ottica Aurora Srl','Via Roma','10','00100','Roma (RM)','Italia','01234567890','01234567890' FROM Fatture;" &
                "INSERT INTO ClienteFattura (Fattura,RagSociale,Cognome,Nome,Via,N,CAP,Città,Piva,CF,Stato,Provincia,Intestazione) SELECT max(ID),'Comune di Roma','','','Via del Campidoglio','1','00186','Roma','02438750586','','Italia','RM','R' FROM Fatture;" &
-               "INSERT INTO ContenutoFattura (Fattura,Descrizione,Un,Quantità,PrezzoUni,AliquotaIVA,Sconto,CODICE,Prez3) SELECT max(ID),'Montatura Aurora','PZ',1,100,22,0,'M01',0.22 FROM Fatture;" &
-               "INSERT INTO ContenutoFattura (Fattura,Descrizione,Un,Quantità,PrezzoUni,AliquotaIVA,Sconto,CODICE,Prez3) SELECT max(ID),'Lenti progressive','PZ',2,150,22,0,'L01',0.22 FROM Fatture;")
+               "INSERT INTO ContenutoFattura (Fattura,Descrizione,Un,Quantità,PrezzoUni,AliquotaIVA,Sconto,CODICE,Prez3) SELECT max(ID),'Montatura Aurora','PZ',1,100,0.22,0,'M01',100 FROM Fatture;" &
+               "INSERT INTO ContenutoFattura (Fattura,Descrizione,Un,Quantità,PrezzoUni,AliquotaIVA,Sconto,CODICE,Prez3) SELECT max(ID),'Lenti progressive','PZ',2,150,0.22,0,'L01',150 FROM Fatture;")
     End Sub
 
     ' The same on MariaDB (the remote database of the MySQL mode), as zInsFattura writes them.
@@ -296,12 +404,12 @@ Public Class FatturePA
         Dim oggi As Date = Date.Today
         Using cn As New MySql.Data.MySqlClient.MySqlConnection("Data Source=127.0.0.1;Database=contabilita;User=ottica;Password=ottica;CharSet=utf8mb4;")
             cn.Open()
-            For Each sql As String In {"INSERT INTO DatiFatture (ID,Nome,Via,N,CAP,Citta,Stato,Piva,CF) VALUES (0,'Ottica Aurora Srl','Via Roma','10','00100','Roma (RM)','Italia','01234567890','01234567890')",
+            For Each sql As String In {"INSERT INTO DatiFatture (ID,Nome,Via,N,CAP,Citta,Stato,Piva,CF,Reg,Logo,Telefono,Provincia,Comune,REAUfficio,REANumero,REAStatoLiquidazione,ProgressivoInvio) VALUES (0,'Ottica Aurora Srl','Via Roma','10','00100','Roma (RM)','Italia','01234567890','01234567890','','','0612345','RM','Roma','','','LS','')",
                                        "INSERT INTO Anagrafica (RagioneSociale,Cognome,Nome,CodiceFiscale,Piva,ResVia,ResN,ResCap,ResCitta,ResProvincia,ResStato) VALUES ('Comune di Roma','','','','02438750586','Via del Campidoglio','1','00186','Roma','RM','Italia')",
                                        "INSERT INTO Fatture (Numero,Giorno,Mese,Anno,Pagamento,ST,SIN,SIM,ARTIVA,Numerazione,IPC,MarchioCE) VALUES (1," & oggi.Day & "," & oggi.Month & "," & oggi.Year & ",'Contanti','0','0','0','',' ',0,'NO')",
                                        "INSERT INTO ClienteFattura (Fattura,RagSociale,Cognome,Nome,Via,N,CAP,Città,Piva,CF,Stato,Provincia,Intestazione) SELECT max(ID),'Comune di Roma','','','Via del Campidoglio','1','00186','Roma','02438750586','','Italia','RM','R' FROM Fatture",
-                                       "INSERT INTO ContenutoFattura (Fattura,Descrizione,Un,Quantità,PrezzoUni,AliquotaIVA,Sconto,CODICE,Prez3) SELECT max(ID),'Montatura Aurora','PZ',1,100,22,0,'M01',0.22 FROM Fatture",
-                                       "INSERT INTO ContenutoFattura (Fattura,Descrizione,Un,Quantità,PrezzoUni,AliquotaIVA,Sconto,CODICE,Prez3) SELECT max(ID),'Lenti progressive','PZ',2,150,22,0,'L01',0.22 FROM Fatture"}
+                                       "INSERT INTO ContenutoFattura (Fattura,Descrizione,Un,Quantità,PrezzoUni,AliquotaIVA,Sconto,CODICE,Prez3) SELECT max(ID),'Montatura Aurora','PZ',1,100,0.22,0,'M01',100 FROM Fatture",
+                                       "INSERT INTO ContenutoFattura (Fattura,Descrizione,Un,Quantità,PrezzoUni,AliquotaIVA,Sconto,CODICE,Prez3) SELECT max(ID),'Lenti progressive','PZ',2,150,0.22,0,'L01',150 FROM Fatture"}
                 Call New MySql.Data.MySqlClient.MySqlCommand(sql, cn).ExecuteNonQuery()
             Next
         End Using

@@ -283,7 +283,6 @@ Err_Section:
         TextBox54.Text = objReader.Item(1).ToString()
         ' If there is no company name, "Cognome Nome" is used instead.
         If TextBox54.Text = "" Then TextBox54.Text = objReader.Item(2).ToString() & " " & objReader.Item(3).ToString()
-        ComboBox2.SelectedItem = objReader.Item(11).ToString()
 
         ' Column 17 is used first, and column 4 is the fallback. Spaces are removed from both.
         TextBox56.Text = objReader.Item(17).ToString.Replace(" ", "")

@@ -568,30 +568,162 @@ Errore:
         Next
     End Sub
 
+    ''' <summary>
+    ''' The line typed in goes into the grid: unit, quantity, code, description, net unit price
+    ''' (TextBox162, worked out from the price in TextBox5), line total, VAT rate, discount, total
+    ''' with VAT, VAT and, for a zero rate, the nature.
+    ''' </summary>
     Private Sub inserisciriga()
+        DataGridView1.Rows.Add(1)
+        ScriviRiga(DataGridView1.Rows.Count - 1)
     End Sub
 
+    ''' <summary>
+    ''' The line selected in the grid takes the values typed in.
+    ''' </summary>
     Private Sub modificariga()
+        If DataGridView1.CurrentRow Is Nothing Then Exit Sub
+        ScriviRiga(DataGridView1.CurrentRow.Index)
     End Sub
 
+    Private Sub ScriviRiga(ByVal Riga As Integer)
+        TextBox162.Text = TextBox5.Text.Replace(".", ",")
+        ScopropoIVA()
+        Dim Quantita As Double = TextBox157.Text.Replace(".", ",")
+        Dim Prezzo As Double = TextBox162.Text.Replace(".", ",")
+        Dim Totale As Double = Math.Round(Quantita * Prezzo, 2, MidpointRounding.AwayFromZero)
+        Dim Ivato As Double = Math.Round(Totale * (1 + CDbl(ComboBox4.Text) / 100), 2, MidpointRounding.AwayFromZero)
+        Dim Valori As Object() = {TextBox158.Text, ControlloDecimali(Quantita), "", TextBox156.Text, ControlloDecimali(Prezzo), Totale, ComboBox4.Text, 0, Ivato, ControlloDecimali(Ivato - Totale), If(ComboBox4.Text = "0", TextBox168.Text, "")}
+        For Colonna As Integer = 0 To Valori.Length - 1
+            DataGridView1.Rows(Riga).Cells(Colonna).Value = Valori(Colonna)
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' The cassa previdenziale (CheckBox10): its taxable amount is the lines' total and its
+    ''' contribution that amount at the cassa's rate (TextBox82); without it both read 0,00.
+    ''' </summary>
     Private Sub ControllaCassa()
+        Dim Imponibile As Double = If(CheckBox10.Checked, ImponibileRighe(), 0)
+        TextBox81.Text = ControlloDecimali(Imponibile)
+        TextBox83.Text = ControlloDecimali(Math.Round(Imponibile * CDbl(NumeroConDecimali(TextBox82.Text)) / 100, 2, MidpointRounding.AwayFromZero))
     End Sub
 
+    ''' <summary>
+    ''' The withholding (CheckBox2): the lines' total at its rate (TextBox77); without it 0,00.
+    ''' </summary>
     Private Sub ControllaRitenuta()
+        Dim Imponibile As Double = If(CheckBox2.Checked, ImponibileRighe(), 0)
+        TextBox76.Text = ControlloDecimali(Math.Round(Imponibile * CDbl(NumeroConDecimali(TextBox77.Text)) / 100, 2, MidpointRounding.AwayFromZero))
     End Sub
 
+    ''' <summary>
+    ''' The sum of the lines' totals (column 5).
+    ''' </summary>
+    Private Function ImponibileRighe() As Double
+        For Each Riga As DataGridViewRow In DataGridView1.Rows
+            ImponibileRighe += CDbl(Riga.Cells(5).Value.ToString.Replace(".", ","))
+        Next
+    End Function
+
+    ''' <summary>
+    ''' The recipient emptied, with the code that stands for "none" of the kind (999999 for a PA,
+    ''' 0000000 for a private customer).
+    ''' </summary>
     Private Sub ResetDestinatario()
+        For Each Casella As TextBox In {TextBox54, TextBox56, TextBox63, TextBox62, TextBox61, TextBox60, TextBox59, TextBox209}
+            Casella.Text = ""
+        Next
+        TextBox8.Text = "IT"
+        TextBox6.Text = If(TipoTrasmissione = "PA12", "999999", "0000000")
     End Sub
 
     Private Sub ResetRitenuta()
+        CheckBox2.Checked = False
+        ComboBox13.SelectedIndex = ComboBox13.SelectionStart
+        TextBox76.Text = "0,00"
+        TextBox77.Text = "0,00"
+        ComboBox14.SelectedIndex = ComboBox14.SelectionStart
     End Sub
 
     Private Sub ResetPrevidenza()
+        CheckBox10.Checked = False
+        ComboBox16.SelectedIndex = ComboBox16.SelectionStart
+        TextBox83.Text = "0,00"
+        TextBox82.Text = "0,00"
+        TextBox81.Text = "0,00"
+        TextBox84.Text = "0,00"
+        ComboBox15.SelectedIndex = ComboBox15.SelectionStart
+        TextBox85.Text = ""
+        ComboBox62.SelectedIndex = ComboBox62.SelectionStart
+        TextBox86.Text = ""
     End Sub
 
+    ''' <summary>
+    ''' The loaded document saved again: its e-invoice of the kind it was loaded as goes, and the
+    ''' one on screen is saved for the same document.
+    ''' </summary>
     Private Sub MODIFICADOCUMENTO()
+        TipoTrasmissioneRicerca = TipoTrasmissionePreModifica
+        EliminaDoc(TextBox57.Text, TextBox147.Text)
+        If TipoTrasmissionePreModifica <> TipoTrasmissione Then SalvaDOC()
+        SalvaFtPR()
     End Sub
 
+    ''' <summary>
+    ''' The e-invoice on screen saved for its document (number TextBox57, year TextBox147) in the
+    ''' tables of its kind, as CaricaDocumento reads it back: the e-invoice with its XML, the
+    ''' transmission, seller and customer data, the general data with the withholding, the cassa,
+    ''' the lines (their text in RigheFt kind 1000) and the payment.
+    ''' </summary>
     Private Sub SalvaFtPR()
+        If objConnection.State = ConnectionState.Closed Then objConnection.Open()
+        Dim Cmd As New OleDbCommand("SELECT ID FROM DocFtPA" & TipoTrasmissione & " WHERE Numero=? AND Anno=?", objConnection)
+        Cmd.Parameters.AddWithValue("?", CLng(TextBox57.Text))
+        Cmd.Parameters.AddWithValue("?", CLng(TextBox147.Text))
+        Dim IDDoc As Integer = Cmd.ExecuteScalar()
+        Dim Data As Date = DateTimePicker1.Value
+        Dim IDFt As Integer = Inserisci("", "FattID,Numero,Anno,Mese,Giorno,Numerazione,Generata,Firmata,Spedita,Archiviata,DOC,ModChiaro,ModXML,NomeFile,FileFirmato",
+            IDDoc, CInt(TextBox75.Text), Data.Year, Data.Month, Data.Day, ComboBox6.Text, "NO", "NO", "NO", "NO", IDDoc, "", TextBox172.Text, ComboBox1.Text.ToUpper & TextBox3.Text & "_" & TextBox4.Text & ".xml", "")
+        Inserisci("IntestazioneSalvaDT", "IDFattura,IDPaese,IDCodice,ProgressivoInvio,FormatoTrasmissione,CodiceDestinatario,Telefono,Mail,PEC",
+            IDFt, ComboBox1.Text, TextBox14.Text, TextBox4.Text, TipoTrasmissione, TextBox6.Text, "", "", TextBox209.Text)
+        Inserisci("IntestazioneSalvaCP", "IDFattura,IDPaeseCP,IDCodiceCP,DenominazioneCP,RegFisc,IndirizzoCP,CivicoCP,CAPCP,ComuneCP,ProvinciaCP,NazioneCP,REA,UfficioREA,NumREA,SL",
+            IDFt, ComboBox1.Text, TextBox3.Text, TextBox13.Text, TextBox22.Text, TextBox23.Text, TextBox24.Text, TextBox25.Text, TextBox26.Text, TextBox27.Text, TextBox7.Text, If(CheckBox3.Checked, "SI", "NO"), TextBox11.Text, TextBox12.Text, ComboBox8.Text)
+        ' A code of 16 characters is the customer's tax code, one of 11 its VAT number.
+        Dim CodiceFiscale As String = If(TextBox56.TextLength = 16, TextBox56.Text, "")
+        Inserisci("IntestazioneSalvaCC", "IDFattura,IDPaeseCC,IDCodiceCC,CodiceFiscaleCC,DenominazioneCC,IndirizzoCC,CivicoCC,CAPCC,ComuneCC,ProvCC,NazioneCC",
+            IDFt, ComboBox7.Text, If(CodiceFiscale = "", TextBox56.Text, ""), CodiceFiscale, TextBox54.Text, TextBox63.Text, TextBox62.Text, TextBox61.Text, TextBox60.Text, TextBox59.Text, TextBox8.Text)
+        Inserisci("CorpoSalvaDatiGeneraliDG", "IDFattura,IDFatt,TipoDocumento,Divisa,Data,Numero,Numerazione,Ritenuta,ImportoRitenuta,AliquotaRitenuta,CausaleRitenuta,ImportoTotDocumento",
+            IDFt, IDDoc, CodTipoDocumento, "EUR", TextBox74.Text, TextBox75.Text, ComboBox6.Text, If(CheckBox2.Checked, ComboBox13.Text, "NO"), TextBox76.Text, TextBox77.Text, ComboBox14.Text, DataGridView3.Item(1, 0).Value.ToString)
+        If CheckBox10.Checked Then
+            Inserisci("CorpoSalvaDatiGeneraliCP", "IDFattura,IDFatt,Tipo,Importo,Aliquota,Imponibile,AliquotaIVA,Ritenuta,Natura,RifAmministrazione",
+                IDFt, IDDoc, ComboBox16.Text, TextBox83.Text, TextBox82.Text, TextBox81.Text, TextBox84.Text, ComboBox15.Text, TextBox85.Text, TextBox86.Text)
+        End If
+        For Riga As Integer = 0 To DataGridView1.RowCount - 1
+            Dim Celle As DataGridViewCellCollection = DataGridView1.Rows(Riga).Cells
+            Dim IDRiga As Integer = Inserisci("CorpoSalvaDatiBeniServiziDL", "IDFattura,IDFatt,LineaID,NumLinea,Descrizione,Qta,UnMisura,PrezzoUnitario,PrezzoTotale,AliqIva,Natura,AliquotaIVA,SpeseAccessorie,Arrotondamento,ImponibileImporto,Imposta,EsigibilitaIVA",
+                IDFt, IDDoc, Riga.ToString, (Riga + 1).ToString, Celle(3).Value, Celle(1).Value, Celle(0).Value, Celle(4).Value, Celle(5).Value, Celle(6).Value, Celle(10).Value, Celle(6).Value, "0", "0", Celle(5).Value, Celle(9).Value, EsiIVA)
+            Dim Testo As New OleDbCommand("INSERT INTO RigheFt" & TipoTrasmissione & "1000 (IDFatt,IDRiga,Testo) VALUES (?,?,?)", objConnection)
+            Testo.Parameters.AddWithValue("?", IDFt)
+            Testo.Parameters.AddWithValue("?", IDRiga)
+            Testo.Parameters.AddWithValue("?", Celle(3).Value)
+            Testo.ExecuteScalar()
+        Next
+        Inserisci("CorpoSalvaDatiPagamento", "IDFattura,IDFatt,CondizioniPagamento,Beneficiario,ModalitaPagamento,OmportoPagamento,IBAN",
+            IDFt, IDDoc, CodCondizioniPagamento, "", CodPagamento, DataGridView3.Item(1, 0).Value.ToString, TextBox196.Text)
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
     End Sub
+
+    ''' <summary>
+    ''' One row into the table of the kind whose name follows FattureElettroniche, the values in
+    ''' the columns' order; its ID.
+    ''' </summary>
+    Private Function Inserisci(ByVal Tabella As String, ByVal Colonne As String, ByVal ParamArray Valori As Object()) As Integer
+        Dim Cmd As New OleDbCommand("INSERT INTO FattureElettroniche" & TipoTrasmissione & Tabella & " (" & Colonne & ") VALUES (" & String.Join(",", Enumerable.Repeat("?", Valori.Length)) & ")", objConnection)
+        For Each Valore As Object In Valori
+            Cmd.Parameters.AddWithValue("?", If(Valore, ""))
+        Next
+        Cmd.ExecuteScalar()
+        Return New OleDbCommand("SELECT max(ID) FROM FattureElettroniche" & TipoTrasmissione & Tabella, objConnection).ExecuteScalar()
+    End Function
 End Class

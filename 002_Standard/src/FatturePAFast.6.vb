@@ -442,15 +442,15 @@ Partial Public Class FatturePAFast
             If RDR_FattPagamSalva(5) = "MP05" Then Me.RadioButton5.Checked = True
             If RDR_FattPagamSalva(5) = "MP08" Then Me.RadioButton6.Checked = True
         End If
-        ' TD01, TD02 and TD03 map to RadioButton15, RadioButton17 and RadioButton16, in that
+        ' TP01, TP02 and TP03 map to RadioButton15, RadioButton17 and RadioButton16, in that
         ' order.
-        If RDR_FattPagamSalva(3) = "TD01" Then
+        If RDR_FattPagamSalva(3) = "TP01" Then
             Me.RadioButton15.Checked = True
         End If
-        If RDR_FattPagamSalva(3) = "TD02" Then
+        If RDR_FattPagamSalva(3) = "TP02" Then
             Me.RadioButton17.Checked = True
         End If
-        If RDR_FattPagamSalva(3) = "TD03" Then
+        If RDR_FattPagamSalva(3) = "TP03" Then
             Me.RadioButton16.Checked = True
         End If
         RDR_FattPagamSalva.Close()

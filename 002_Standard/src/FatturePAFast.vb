@@ -44,7 +44,7 @@ Partial Public Class FatturePAFast
     Public WithEvents TCP00A As WebClient
     Dim AvvioCompleto As Integer
 
-    Private Sub FatturePAFast_Load(sender As System.Object, e As System.EventArgs)
+    Private Sub FatturePAFast_Load(sender As System.Object, e As System.EventArgs) Handles Me.Load
         AggiornaDB()
 
         If Not System.IO.File.Exists(Application.StartupPath & "\FTPADB.mdb") Then
@@ -98,7 +98,7 @@ Partial Public Class FatturePAFast
 
     End Sub
 
-    Private Sub FatturePAFast_Shown(sender As Object, e As System.EventArgs)
+    Private Sub FatturePAFast_Shown(sender As Object, e As System.EventArgs) Handles Me.Shown
         WebBrowser1.Navigate("https://sdi.fatturapa.gov.it/SdI2FatturaPAWeb/AccediAlServizioAction.do?pagina=controlla_fattura")
         RiempiComboIDPaese()
 

@@ -1,6 +1,6 @@
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class FatturePR12
-    Inherits System.Windows.Forms.Form
+    Inherits FatturePA12
 
     'Form esegue l'override del metodo Dispose per pulire l'elenco dei componenti.
     <System.Diagnostics.DebuggerNonUserCode()> _
@@ -26,11 +26,8 @@ Partial Class FatturePR12
         '
         'FatturePR12
         '
-        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
-        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.ClientSize = New System.Drawing.Size(300, 120)
         Me.Name = "FatturePR12"
-        Me.Text = "Fatture PR12"
+        Me.Text = "Fatture Elettroniche PR v1.2"
         Me.ResumeLayout(False)
 
     End Sub
