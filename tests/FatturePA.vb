@@ -346,6 +346,30 @@ Public Class FatturePA
         Next
     End Sub
 
+    ' Invio, Ricezione e Conservazione: the APL System platform is the provider's host, and its
+    ' activation stays as the start-up check leaves it (not active here); the form says so and
+    ' lists the e-invoice files of the archive, those that go to the platform.
+    <Test>
+    Public Sub PiattaformaAPLSystemElencaLeFattureGenerate()
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Dim archivio As String = Path.Combine(Application.StartupPath, "FattureElettroniche")
+        If Directory.Exists(archivio) Then Directory.Delete(archivio, True)
+        Directory.CreateDirectory(Path.Combine(archivio, "2026", "12"))
+        File.WriteAllText(Path.Combine(archivio, "2026", "12", "IT01234567890_00001.xml"), "<FatturaElettronica/>")
+        Dim righe As String()
+        Try
+            Premi(principale, "PiattaformaInvioricezioneAPLSystemToolStripMenuItem")
+            Dim piattaforma As Form = Modulo("PiattaformaAPLSystem")
+            Attendi(Function() piattaforma.Visible)
+            Assert.AreEqual("Servizio non attivo: richiederne l'attivazione al fornitore del software.", Casella(piattaforma, "Label2").Text)
+            righe = CType(Casella(piattaforma, "DataGridView1"), DataGridView).Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(0).Value & "|" & r.Cells(1).Value & "|" & r.Cells(2).Value)).ToArray()
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual({"IT01234567890_00001.xml|2026|12"}, righe)
+    End Sub
+
     ' The issued invoice composed as an e-invoice, as a user copies it into FatturePA: document 1
     ' of this year with one invoice, the transmission and seller data, the customer picked from
     ' the Anagrafica, the general data and the two rows with their VAT summary.
