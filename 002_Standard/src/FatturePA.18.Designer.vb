@@ -1761,65 +1761,77 @@ Partial Class FatturePA
         CType(Me.DataGridView26, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.DataGridView27, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.Label196.AutoSize = True
-        Me.Label196.Location = New System.Drawing.Point(8, 4)
+        Me.Label196.Location = New System.Drawing.Point(1445, 8)
         Me.Label196.Name = "Label196"
         Me.Label196.TabIndex = 0
-        Me.Label196.Text = "Label196"
+        Me.Label196.Text = "secondi"
         Me.Label197.AutoSize = True
-        Me.Label197.Location = New System.Drawing.Point(158, 4)
+        Me.Label197.Location = New System.Drawing.Point(8, 8)
         Me.Label197.Name = "Label197"
         Me.Label197.TabIndex = 1
-        Me.Label197.Text = "Label197"
-        Me.TextBox2.Location = New System.Drawing.Point(308, 4)
+        Me.Label197.Text = "Anteprima (chiaro / XML)"
+        Me.TextBox2.Location = New System.Drawing.Point(180, 4)
         Me.TextBox2.Name = "TextBox2"
-        Me.TextBox2.Size = New System.Drawing.Size(140, 20)
+        Me.TextBox2.ScrollBars = System.Windows.Forms.ScrollBars.Vertical
+        Me.TextBox2.ReadOnly = True
+        Me.TextBox2.Multiline = True
+        Me.TextBox2.Size = New System.Drawing.Size(390, 50)
         Me.TextBox2.TabIndex = 2
-        Me.TextBox172.Location = New System.Drawing.Point(458, 4)
+        Me.TextBox172.Location = New System.Drawing.Point(580, 4)
         Me.TextBox172.Name = "TextBox172"
-        Me.TextBox172.Size = New System.Drawing.Size(140, 20)
+        Me.TextBox172.ScrollBars = System.Windows.Forms.ScrollBars.Vertical
+        Me.TextBox172.ReadOnly = True
+        Me.TextBox172.Multiline = True
+        Me.TextBox172.Size = New System.Drawing.Size(390, 50)
         Me.TextBox172.TabIndex = 3
-        Me.NumericUpDown4.Location = New System.Drawing.Point(608, 4)
+        Me.NumericUpDown4.Location = New System.Drawing.Point(1390, 6)
         Me.NumericUpDown4.Name = "NumericUpDown4"
-        Me.NumericUpDown4.Size = New System.Drawing.Size(140, 20)
+        Me.NumericUpDown4.Size = New System.Drawing.Size(50, 20)
         Me.NumericUpDown4.TabIndex = 4
         Me.CheckBox24.AutoSize = True
-        Me.CheckBox24.Location = New System.Drawing.Point(758, 4)
+        Me.CheckBox24.Location = New System.Drawing.Point(1150, 8)
         Me.CheckBox24.Name = "CheckBox24"
+        Me.CheckBox24.Size = New System.Drawing.Size(235, 20)
         Me.CheckBox24.TabIndex = 5
-        Me.CheckBox24.Text = "CheckBox24"
+        Me.CheckBox24.Text = "Aggiorna automaticamente ogni"
         Me.CheckBox24.UseVisualStyleBackColor = True
-        Me.Button13.Location = New System.Drawing.Point(908, 4)
+        Me.Button13.Location = New System.Drawing.Point(980, 4)
         Me.Button13.Name = "Button13"
-        Me.Button13.Size = New System.Drawing.Size(140, 23)
+        Me.Button13.Size = New System.Drawing.Size(160, 26)
         Me.Button13.TabIndex = 6
-        Me.Button13.Text = "Button13"
+        Me.Button13.Text = "Aggiorna Anteprime"
         Me.Button13.UseVisualStyleBackColor = True
         Me.Button33.Location = New System.Drawing.Point(8, 4)
         Me.Button33.Name = "Button33"
+        Me.Button33.Visible = False
         Me.Button33.Size = New System.Drawing.Size(140, 23)
         Me.Button33.TabIndex = 0
         Me.Button33.Text = "Button33"
         Me.Button33.UseVisualStyleBackColor = True
         Me.Label248.AutoSize = True
-        Me.Label248.Location = New System.Drawing.Point(8, 4)
+        Me.Label248.Location = New System.Drawing.Point(8, 8)
         Me.Label248.Name = "Label248"
         Me.Label248.TabIndex = 0
-        Me.Label248.Text = "Label248"
+        Me.Label248.Text = "Documenti salvati (doppio clic per caricarne uno)"
         Me.Label249.AutoSize = True
         Me.Label249.Location = New System.Drawing.Point(158, 4)
         Me.Label249.Name = "Label249"
+        Me.Label249.Visible = False
         Me.Label249.TabIndex = 1
         Me.Label249.Text = "Label249"
         Me.TextBox72.Location = New System.Drawing.Point(308, 4)
         Me.TextBox72.Name = "TextBox72"
+        Me.TextBox72.Visible = False
         Me.TextBox72.Size = New System.Drawing.Size(140, 20)
         Me.TextBox72.TabIndex = 2
         Me.TextBox208.Location = New System.Drawing.Point(458, 4)
         Me.TextBox208.Name = "TextBox208"
+        Me.TextBox208.Visible = False
         Me.TextBox208.Size = New System.Drawing.Size(140, 20)
         Me.TextBox208.TabIndex = 3
         Me.Button30.Location = New System.Drawing.Point(608, 4)
         Me.Button30.Name = "Button30"
+        Me.Button30.Visible = False
         Me.Button30.Size = New System.Drawing.Size(140, 23)
         Me.Button30.TabIndex = 4
         Me.Button30.Text = "Button30"
@@ -1835,6 +1847,7 @@ Partial Class FatturePA
         Me.Panel63.TabIndex = 0
         Me.Panel64.Location = New System.Drawing.Point(8, 213)
         Me.Panel64.Name = "Panel64"
+        Me.Panel64.Visible = False
         Me.Panel64.Size = New System.Drawing.Size(1629, 43)
         Me.Panel64.TabIndex = 1
         Me.DataGridView1.Location = New System.Drawing.Point(8, 4)
@@ -1845,7 +1858,7 @@ Partial Class FatturePA
         Me.TabPage49.Location = New System.Drawing.Point(4, 22)
         Me.TabPage49.Name = "TabPage49"
         Me.TabPage49.Size = New System.Drawing.Size(1589, 170)
-        Me.TabPage49.Text = "TabPage49"
+        Me.TabPage49.Text = "Dati Generali"
         Me.TabPage49.UseVisualStyleBackColor = True
         Me.TabPage49.Padding = New System.Windows.Forms.Padding(3)
         Me.DataGridView6.Location = New System.Drawing.Point(8, 4)
@@ -1856,7 +1869,7 @@ Partial Class FatturePA
         Me.TabPage14.Location = New System.Drawing.Point(4, 22)
         Me.TabPage14.Name = "TabPage14"
         Me.TabPage14.Size = New System.Drawing.Size(1589, 170)
-        Me.TabPage14.Text = "TabPage14"
+        Me.TabPage14.Text = "Sconti/Maggiorazioni"
         Me.TabPage14.UseVisualStyleBackColor = True
         Me.TabPage14.Padding = New System.Windows.Forms.Padding(3)
         Me.DataGridView5.Location = New System.Drawing.Point(8, 4)
@@ -1867,7 +1880,7 @@ Partial Class FatturePA
         Me.TabPage13.Location = New System.Drawing.Point(4, 22)
         Me.TabPage13.Name = "TabPage13"
         Me.TabPage13.Size = New System.Drawing.Size(1589, 170)
-        Me.TabPage13.Text = "TabPage13"
+        Me.TabPage13.Text = "Cassa Previdenziale"
         Me.TabPage13.UseVisualStyleBackColor = True
         Me.TabPage13.Padding = New System.Windows.Forms.Padding(3)
         Me.TabControl10.Location = New System.Drawing.Point(8, 4)
@@ -1877,7 +1890,7 @@ Partial Class FatturePA
         Me.TabPage43.Location = New System.Drawing.Point(4, 22)
         Me.TabPage43.Name = "TabPage43"
         Me.TabPage43.Size = New System.Drawing.Size(1621, 220)
-        Me.TabPage43.Text = "TabPage43"
+        Me.TabPage43.Text = "Dati Generali"
         Me.TabPage43.UseVisualStyleBackColor = True
         Me.TabPage43.Padding = New System.Windows.Forms.Padding(3)
         Me.DataGridView2.Location = New System.Drawing.Point(8, 4)
@@ -1888,7 +1901,7 @@ Partial Class FatturePA
         Me.TabPage24.Location = New System.Drawing.Point(4, 22)
         Me.TabPage24.Name = "TabPage24"
         Me.TabPage24.Size = New System.Drawing.Size(1589, 170)
-        Me.TabPage24.Text = "TabPage24"
+        Me.TabPage24.Text = "Dettaglio Linee"
         Me.TabPage24.UseVisualStyleBackColor = True
         Me.TabPage24.Padding = New System.Windows.Forms.Padding(3)
         Me.DataGridView3.Location = New System.Drawing.Point(8, 4)
@@ -1899,7 +1912,7 @@ Partial Class FatturePA
         Me.TabPage25.Location = New System.Drawing.Point(4, 22)
         Me.TabPage25.Name = "TabPage25"
         Me.TabPage25.Size = New System.Drawing.Size(1589, 170)
-        Me.TabPage25.Text = "TabPage25"
+        Me.TabPage25.Text = "Codici Articolo"
         Me.TabPage25.UseVisualStyleBackColor = True
         Me.TabPage25.Padding = New System.Windows.Forms.Padding(3)
         Me.DataGridView16.Location = New System.Drawing.Point(8, 4)
@@ -1910,7 +1923,7 @@ Partial Class FatturePA
         Me.TabPage34.Location = New System.Drawing.Point(4, 22)
         Me.TabPage34.Name = "TabPage34"
         Me.TabPage34.Size = New System.Drawing.Size(1589, 170)
-        Me.TabPage34.Text = "TabPage34"
+        Me.TabPage34.Text = "Sconti/Maggiorazioni Linea"
         Me.TabPage34.UseVisualStyleBackColor = True
         Me.TabPage34.Padding = New System.Windows.Forms.Padding(3)
         Me.TabControl5.Location = New System.Drawing.Point(8, 4)
@@ -1920,7 +1933,7 @@ Partial Class FatturePA
         Me.TabPage46.Location = New System.Drawing.Point(4, 22)
         Me.TabPage46.Name = "TabPage46"
         Me.TabPage46.Size = New System.Drawing.Size(1621, 252)
-        Me.TabPage46.Text = "TabPage46"
+        Me.TabPage46.Text = "Beni/Servizi"
         Me.TabPage46.UseVisualStyleBackColor = True
         Me.TabPage46.Padding = New System.Windows.Forms.Padding(3)
         Me.TabControl9.Location = New System.Drawing.Point(8, 4)
@@ -1937,7 +1950,7 @@ Partial Class FatturePA
         Me.Panel62.TabIndex = 1
         Me.Panel115.Location = New System.Drawing.Point(8, 1257)
         Me.Panel115.Name = "Panel115"
-        Me.Panel115.Size = New System.Drawing.Size(1653, 43)
+        Me.Panel115.Size = New System.Drawing.Size(1653, 60)
         Me.Panel115.TabIndex = 2
         Me.TabPage28.Location = New System.Drawing.Point(4, 22)
         Me.TabPage28.Name = "TabPage28"
@@ -1949,131 +1962,131 @@ Partial Class FatturePA
         Me.TabControl6.Name = "TabControl6"
         Me.TabControl6.Size = New System.Drawing.Size(1685, 1346)
         Me.TabControl6.TabIndex = 0
-        Me.DataGridViewTextBoxColumn97.HeaderText = "DataGridViewTextBoxColumn97"
+        Me.DataGridViewTextBoxColumn97.HeaderText = "ID"
         Me.DataGridViewTextBoxColumn97.Name = "DataGridViewTextBoxColumn97"
-        Me.Column60.HeaderText = "Column60"
+        Me.Column60.HeaderText = "Numero"
         Me.Column60.Name = "Column60"
-        Me.DataGridViewTextBoxColumn98.HeaderText = "DataGridViewTextBoxColumn98"
+        Me.DataGridViewTextBoxColumn98.HeaderText = "Anno"
         Me.DataGridViewTextBoxColumn98.Name = "DataGridViewTextBoxColumn98"
-        Me.DataGridViewTextBoxColumn1.HeaderText = "DataGridViewTextBoxColumn1"
+        Me.DataGridViewTextBoxColumn1.HeaderText = "ID"
         Me.DataGridViewTextBoxColumn1.Name = "DataGridViewTextBoxColumn1"
-        Me.Column2.HeaderText = "Column2"
+        Me.Column2.HeaderText = "Fattura"
         Me.Column2.Name = "Column2"
-        Me.DataGridViewTextBoxColumn2.HeaderText = "DataGridViewTextBoxColumn2"
+        Me.DataGridViewTextBoxColumn2.HeaderText = "Tipo Doc."
         Me.DataGridViewTextBoxColumn2.Name = "DataGridViewTextBoxColumn2"
-        Me.Column1.HeaderText = "Column1"
+        Me.Column1.HeaderText = "Divisa"
         Me.Column1.Name = "Column1"
-        Me.DataGridViewTextBoxColumn4.HeaderText = "DataGridViewTextBoxColumn4"
+        Me.DataGridViewTextBoxColumn4.HeaderText = "Data"
         Me.DataGridViewTextBoxColumn4.Name = "DataGridViewTextBoxColumn4"
-        Me.DataGridViewTextBoxColumn3.HeaderText = "DataGridViewTextBoxColumn3"
+        Me.DataGridViewTextBoxColumn3.HeaderText = "Numero"
         Me.DataGridViewTextBoxColumn3.Name = "DataGridViewTextBoxColumn3"
-        Me.Column92.HeaderText = "Column92"
+        Me.Column92.HeaderText = "Numerazione"
         Me.Column92.Name = "Column92"
-        Me.Column15.HeaderText = "Column15"
+        Me.Column15.HeaderText = "Tipo Ritenuta"
         Me.Column15.Name = "Column15"
-        Me.Column16.HeaderText = "Column16"
+        Me.Column16.HeaderText = "Importo Ritenuta"
         Me.Column16.Name = "Column16"
-        Me.Column17.HeaderText = "Column17"
+        Me.Column17.HeaderText = "Aliquota Ritenuta"
         Me.Column17.Name = "Column17"
-        Me.Column18.HeaderText = "Column18"
+        Me.Column18.HeaderText = "Causale Pagamento"
         Me.Column18.Name = "Column18"
-        Me.Column14.HeaderText = "Column14"
+        Me.Column14.HeaderText = "Importo Bollo"
         Me.Column14.Name = "Column14"
-        Me.Column3.HeaderText = "Column3"
+        Me.Column3.HeaderText = "Importo Tot. Doc."
         Me.Column3.Name = "Column3"
-        Me.Column4.HeaderText = "Column4"
+        Me.Column4.HeaderText = "Arrotondamento"
         Me.Column4.Name = "Column4"
-        Me.Column5.HeaderText = "Column5"
+        Me.Column5.HeaderText = "Causale"
         Me.Column5.Name = "Column5"
-        Me.Column6.HeaderText = "Column6"
+        Me.Column6.HeaderText = "Art. 73"
         Me.Column6.Name = "Column6"
-        Me.DataGridViewTextBoxColumn16.HeaderText = "DataGridViewTextBoxColumn16"
+        Me.DataGridViewTextBoxColumn16.HeaderText = "N°"
         Me.DataGridViewTextBoxColumn16.Name = "DataGridViewTextBoxColumn16"
-        Me.DataGridViewTextBoxColumn18.HeaderText = "DataGridViewTextBoxColumn18"
+        Me.DataGridViewTextBoxColumn18.HeaderText = "Fattura"
         Me.DataGridViewTextBoxColumn18.Name = "DataGridViewTextBoxColumn18"
-        Me.DataGridViewTextBoxColumn19.HeaderText = "DataGridViewTextBoxColumn19"
+        Me.DataGridViewTextBoxColumn19.HeaderText = "Tipo"
         Me.DataGridViewTextBoxColumn19.Name = "DataGridViewTextBoxColumn19"
-        Me.DataGridViewTextBoxColumn21.HeaderText = "DataGridViewTextBoxColumn21"
+        Me.DataGridViewTextBoxColumn21.HeaderText = "Percentuale"
         Me.DataGridViewTextBoxColumn21.Name = "DataGridViewTextBoxColumn21"
-        Me.DataGridViewTextBoxColumn20.HeaderText = "DataGridViewTextBoxColumn20"
+        Me.DataGridViewTextBoxColumn20.HeaderText = "Importo"
         Me.DataGridViewTextBoxColumn20.Name = "DataGridViewTextBoxColumn20"
-        Me.DataGridViewTextBoxColumn14.HeaderText = "DataGridViewTextBoxColumn14"
+        Me.DataGridViewTextBoxColumn14.HeaderText = "N°"
         Me.DataGridViewTextBoxColumn14.Name = "DataGridViewTextBoxColumn14"
-        Me.Column7.HeaderText = "Column7"
+        Me.Column7.HeaderText = "Fattura"
         Me.Column7.Name = "Column7"
-        Me.DataGridViewTextBoxColumn15.HeaderText = "DataGridViewTextBoxColumn15"
+        Me.DataGridViewTextBoxColumn15.HeaderText = "Tipo Cassa"
         Me.DataGridViewTextBoxColumn15.Name = "DataGridViewTextBoxColumn15"
-        Me.DataGridViewTextBoxColumn17.HeaderText = "DataGridViewTextBoxColumn17"
+        Me.DataGridViewTextBoxColumn17.HeaderText = "Importo Contributo"
         Me.DataGridViewTextBoxColumn17.Name = "DataGridViewTextBoxColumn17"
-        Me.Column8.HeaderText = "Column8"
+        Me.Column8.HeaderText = "Aliquota Cassa"
         Me.Column8.Name = "Column8"
-        Me.Column13.HeaderText = "Column13"
+        Me.Column13.HeaderText = "Imponibile Cassa"
         Me.Column13.Name = "Column13"
-        Me.Column19.HeaderText = "Column19"
+        Me.Column19.HeaderText = "Aliquota IVA"
         Me.Column19.Name = "Column19"
-        Me.Column20.HeaderText = "Column20"
+        Me.Column20.HeaderText = "Ritenuta"
         Me.Column20.Name = "Column20"
-        Me.Column21.HeaderText = "Column21"
+        Me.Column21.HeaderText = "Natura"
         Me.Column21.Name = "Column21"
-        Me.Column22.HeaderText = "Column22"
+        Me.Column22.HeaderText = "Rif. Amministrazione"
         Me.Column22.Name = "Column22"
-        Me.DataGridViewTextBoxColumn5.HeaderText = "DataGridViewTextBoxColumn5"
+        Me.DataGridViewTextBoxColumn5.HeaderText = "ID"
         Me.DataGridViewTextBoxColumn5.Name = "DataGridViewTextBoxColumn5"
-        Me.DataGridViewTextBoxColumn6.HeaderText = "DataGridViewTextBoxColumn6"
+        Me.DataGridViewTextBoxColumn6.HeaderText = "Fattura"
         Me.DataGridViewTextBoxColumn6.Name = "DataGridViewTextBoxColumn6"
-        Me.DataGridViewTextBoxColumn7.HeaderText = "DataGridViewTextBoxColumn7"
+        Me.DataGridViewTextBoxColumn7.HeaderText = "ID Riga"
         Me.DataGridViewTextBoxColumn7.Name = "DataGridViewTextBoxColumn7"
-        Me.DataGridViewTextBoxColumn8.HeaderText = "DataGridViewTextBoxColumn8"
+        Me.DataGridViewTextBoxColumn8.HeaderText = "N° Linea"
         Me.DataGridViewTextBoxColumn8.Name = "DataGridViewTextBoxColumn8"
-        Me.DataGridViewTextBoxColumn9.HeaderText = "DataGridViewTextBoxColumn9"
+        Me.DataGridViewTextBoxColumn9.HeaderText = "Tipo"
         Me.DataGridViewTextBoxColumn9.Name = "DataGridViewTextBoxColumn9"
-        Me.Column9.HeaderText = "Column9"
+        Me.Column9.HeaderText = "Descrizione"
         Me.Column9.Name = "Column9"
-        Me.Column10.HeaderText = "Column10"
+        Me.Column10.HeaderText = "Quantità"
         Me.Column10.Name = "Column10"
-        Me.Column11.HeaderText = "Column11"
+        Me.Column11.HeaderText = "U.M."
         Me.Column11.Name = "Column11"
-        Me.Column12.HeaderText = "Column12"
+        Me.Column12.HeaderText = "Inizio Periodo"
         Me.Column12.Name = "Column12"
-        Me.Column53.HeaderText = "Column53"
+        Me.Column53.HeaderText = "Fine Periodo"
         Me.Column53.Name = "Column53"
-        Me.Column67.HeaderText = "Column67"
+        Me.Column67.HeaderText = "Prezzo Unitario"
         Me.Column67.Name = "Column67"
-        Me.Column68.HeaderText = "Column68"
+        Me.Column68.HeaderText = "Prezzo Totale"
         Me.Column68.Name = "Column68"
-        Me.Column54.HeaderText = "Column54"
+        Me.Column54.HeaderText = "Aliquota IVA"
         Me.Column54.Name = "Column54"
-        Me.Column55.HeaderText = "Column55"
+        Me.Column55.HeaderText = "Ritenuta"
         Me.Column55.Name = "Column55"
-        Me.Column56.HeaderText = "Column56"
+        Me.Column56.HeaderText = "Natura"
         Me.Column56.Name = "Column56"
-        Me.DataGridViewTextBoxColumn10.HeaderText = "DataGridViewTextBoxColumn10"
+        Me.DataGridViewTextBoxColumn10.HeaderText = "Rif. Amministrazione"
         Me.DataGridViewTextBoxColumn10.Name = "DataGridViewTextBoxColumn10"
-        Me.Column69.HeaderText = "Column69"
+        Me.Column69.HeaderText = "Riep. Aliquota"
         Me.Column69.Name = "Column69"
-        Me.Column70.HeaderText = "Column70"
+        Me.Column70.HeaderText = "Riep. Natura"
         Me.Column70.Name = "Column70"
-        Me.Column61.HeaderText = "Column61"
+        Me.Column61.HeaderText = "Spese Accessorie"
         Me.Column61.Name = "Column61"
-        Me.Column62.HeaderText = "Column62"
+        Me.Column62.HeaderText = "Arrotondamento"
         Me.Column62.Name = "Column62"
-        Me.Column65.HeaderText = "Column65"
+        Me.Column65.HeaderText = "Imponibile"
         Me.Column65.Name = "Column65"
-        Me.Column66.HeaderText = "Column66"
+        Me.Column66.HeaderText = "Imposta"
         Me.Column66.Name = "Column66"
-        Me.Column63.HeaderText = "Column63"
+        Me.Column63.HeaderText = "Esigibilità IVA"
         Me.Column63.Name = "Column63"
-        Me.Column64.HeaderText = "Column64"
+        Me.Column64.HeaderText = "Rif. Normativo"
         Me.Column64.Name = "Column64"
-        Me.DataGridViewTextBoxColumn11.HeaderText = "DataGridViewTextBoxColumn11"
+        Me.DataGridViewTextBoxColumn11.HeaderText = "N°"
         Me.DataGridViewTextBoxColumn11.Name = "DataGridViewTextBoxColumn11"
-        Me.DataGridViewTextBoxColumn73.HeaderText = "DataGridViewTextBoxColumn73"
+        Me.DataGridViewTextBoxColumn73.HeaderText = "Fattura"
         Me.DataGridViewTextBoxColumn73.Name = "DataGridViewTextBoxColumn73"
-        Me.DataGridViewTextBoxColumn74.HeaderText = "DataGridViewTextBoxColumn74"
+        Me.DataGridViewTextBoxColumn74.HeaderText = "Linea"
         Me.DataGridViewTextBoxColumn74.Name = "DataGridViewTextBoxColumn74"
-        Me.DataGridViewTextBoxColumn75.HeaderText = "DataGridViewTextBoxColumn75"
+        Me.DataGridViewTextBoxColumn75.HeaderText = "Tipo Codice"
         Me.DataGridViewTextBoxColumn75.Name = "DataGridViewTextBoxColumn75"
-        Me.DataGridViewTextBoxColumn77.HeaderText = "DataGridViewTextBoxColumn77"
+        Me.DataGridViewTextBoxColumn77.HeaderText = "Valore Codice"
         Me.DataGridViewTextBoxColumn77.Name = "DataGridViewTextBoxColumn77"
         Me.Panel115.Controls.Add(Me.NumericUpDown4)
         Me.Panel115.Controls.Add(Me.Label196)
@@ -8700,7 +8713,7 @@ Partial Class FatturePA
         Me.Button71.BackColor = System.Drawing.Color.Blue
         Me.Button71.ForeColor = System.Drawing.SystemColors.ControlLightLight
         Me.Button71.ImageAlign = System.Drawing.ContentAlignment.MiddleRight
-        Me.Button71.Location = New System.Drawing.Point(1611, 62)
+        Me.Button71.Location = New System.Drawing.Point(13, 845)
         Me.Button71.Margin = New System.Windows.Forms.Padding(4)
         Me.Button71.Name = "Button71"
         Me.Button71.Size = New System.Drawing.Size(271, 31)
@@ -8711,7 +8724,7 @@ Partial Class FatturePA
         Me.Button70.BackColor = System.Drawing.Color.Red
         Me.Button70.ForeColor = System.Drawing.SystemColors.ControlLightLight
         Me.Button70.ImageAlign = System.Drawing.ContentAlignment.MiddleRight
-        Me.Button70.Location = New System.Drawing.Point(1611, 101)
+        Me.Button70.Location = New System.Drawing.Point(13, 880)
         Me.Button70.Margin = New System.Windows.Forms.Padding(4)
         Me.Button70.Name = "Button70"
         Me.Button70.Size = New System.Drawing.Size(271, 31)
@@ -9103,7 +9116,7 @@ Partial Class FatturePA
         Me.DataGridView23.RowHeadersVisible = False
         Me.DataGridView23.RowTemplate.Height = 19
         Me.DataGridView23.RowTemplate.ReadOnly = True
-        Me.DataGridView23.Size = New System.Drawing.Size(1868, 692)
+        Me.DataGridView23.Size = New System.Drawing.Size(1650, 520)
         Me.DataGridView23.TabIndex = 111
         Me.DataGridView23.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.Column107, Me.Column108, Me.Column109, Me.DataGridViewTextBoxColumn112, Me.DataGridViewTextBoxColumn113, Me.DataGridViewTextBoxColumn114})
         Me.DataGridViewTextBoxColumn110.AutoSizeMode = System.Windows.Forms.DataGridViewAutoSizeColumnMode.DisplayedCells
@@ -12224,284 +12237,302 @@ Partial Class FatturePA
         'Label421
         '
         Me.Label421.AutoSize = True
-        Me.Label421.Location = New System.Drawing.Point(8, 6)
+        Me.Label421.Location = New System.Drawing.Point(8, 10)
         Me.Label421.Name = "Label421"
+        Me.Label421.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold)
         Me.Label421.TabIndex = 1291
-        Me.Label421.Text = "Label421"
+        Me.Label421.Text = "VERIFICA DELLA COPIA DELLA FATTURA FIRMATA CONSERVATA IN ARCHIVIO"
         '
         'Label422
         '
         Me.Label422.AutoSize = True
-        Me.Label422.Location = New System.Drawing.Point(158, 6)
+        Me.Label422.Location = New System.Drawing.Point(8, 43)
         Me.Label422.Name = "Label422"
         Me.Label422.TabIndex = 1292
-        Me.Label422.Text = "Label422"
+        Me.Label422.Text = "ID Fattura"
         '
         'Label423
         '
         Me.Label423.AutoSize = True
-        Me.Label423.Location = New System.Drawing.Point(308, 6)
+        Me.Label423.Location = New System.Drawing.Point(8, 73)
         Me.Label423.Name = "Label423"
         Me.Label423.TabIndex = 1293
-        Me.Label423.Text = "Label423"
+        Me.Label423.Text = "File firmato"
         '
         'Label424
         '
         Me.Label424.AutoSize = True
-        Me.Label424.Location = New System.Drawing.Point(458, 6)
+        Me.Label424.Location = New System.Drawing.Point(8, 103)
         Me.Label424.Name = "Label424"
         Me.Label424.TabIndex = 1294
-        Me.Label424.Text = "Label424"
+        Me.Label424.Text = "Archivio"
         '
         'Label425
         '
         Me.Label425.AutoSize = True
-        Me.Label425.Location = New System.Drawing.Point(608, 6)
+        Me.Label425.Location = New System.Drawing.Point(8, 133)
         Me.Label425.Name = "Label425"
         Me.Label425.TabIndex = 1295
-        Me.Label425.Text = "Label425"
+        Me.Label425.Text = "Copia dall'archivio"
         '
         'Label426
         '
         Me.Label426.AutoSize = True
-        Me.Label426.Location = New System.Drawing.Point(758, 6)
+        Me.Label426.Location = New System.Drawing.Point(8, 216)
         Me.Label426.Name = "Label426"
         Me.Label426.TabIndex = 1296
-        Me.Label426.Text = "Label426"
+        Me.Label426.Text = "Servizi SdI"
         '
         'Label427
         '
         Me.Label427.AutoSize = True
-        Me.Label427.Location = New System.Drawing.Point(908, 6)
+        Me.Label427.Location = New System.Drawing.Point(13, 706)
         Me.Label427.Name = "Label427"
         Me.Label427.TabIndex = 1297
-        Me.Label427.Text = "Label427"
+        Me.Label427.Text = "Elementi trovati : 0"
         '
         'TextBox353
         '
         Me.TextBox353.Location = New System.Drawing.Point(1058, 6)
         Me.TextBox353.Name = "TextBox353"
+        Me.TextBox353.Visible = False
         Me.TextBox353.Size = New System.Drawing.Size(140, 20)
         Me.TextBox353.TabIndex = 1298
         '
         'TextBox354
         '
-        Me.TextBox354.Location = New System.Drawing.Point(1208, 6)
+        Me.TextBox354.Location = New System.Drawing.Point(150, 40)
         Me.TextBox354.Name = "TextBox354"
-        Me.TextBox354.Size = New System.Drawing.Size(140, 20)
+        Me.TextBox354.ReadOnly = True
+        Me.TextBox354.Size = New System.Drawing.Size(80, 20)
         Me.TextBox354.TabIndex = 1299
         '
         'TextBox355
         '
-        Me.TextBox355.Location = New System.Drawing.Point(1358, 6)
+        Me.TextBox355.Location = New System.Drawing.Point(150, 70)
         Me.TextBox355.Name = "TextBox355"
-        Me.TextBox355.Size = New System.Drawing.Size(140, 20)
+        Me.TextBox355.ReadOnly = True
+        Me.TextBox355.Size = New System.Drawing.Size(600, 20)
         Me.TextBox355.TabIndex = 1300
         '
         'TextBox356
         '
-        Me.TextBox356.Location = New System.Drawing.Point(1508, 6)
+        Me.TextBox356.Location = New System.Drawing.Point(150, 100)
         Me.TextBox356.Name = "TextBox356"
-        Me.TextBox356.Size = New System.Drawing.Size(140, 20)
+        Me.TextBox356.ReadOnly = True
+        Me.TextBox356.Size = New System.Drawing.Size(200, 20)
         Me.TextBox356.TabIndex = 1301
         '
         'TextBox357
         '
-        Me.TextBox357.Location = New System.Drawing.Point(8, 34)
+        Me.TextBox357.Location = New System.Drawing.Point(150, 130)
         Me.TextBox357.Name = "TextBox357"
-        Me.TextBox357.Size = New System.Drawing.Size(140, 20)
+        Me.TextBox357.Size = New System.Drawing.Size(600, 20)
         Me.TextBox357.TabIndex = 1302
         '
         'TextBox358
         '
-        Me.TextBox358.Location = New System.Drawing.Point(158, 34)
+        Me.TextBox358.Location = New System.Drawing.Point(105, 672)
         Me.TextBox358.Name = "TextBox358"
-        Me.TextBox358.Size = New System.Drawing.Size(140, 20)
+        Me.TextBox358.Size = New System.Drawing.Size(130, 20)
         Me.TextBox358.TabIndex = 1303
         '
         'TextBox359
         '
-        Me.TextBox359.Location = New System.Drawing.Point(308, 34)
+        Me.TextBox359.Location = New System.Drawing.Point(315, 672)
         Me.TextBox359.Name = "TextBox359"
-        Me.TextBox359.Size = New System.Drawing.Size(140, 20)
+        Me.TextBox359.Size = New System.Drawing.Size(130, 20)
         Me.TextBox359.TabIndex = 1304
         '
         'TextBox360
         '
-        Me.TextBox360.Location = New System.Drawing.Point(458, 34)
+        Me.TextBox360.Location = New System.Drawing.Point(565, 672)
         Me.TextBox360.Name = "TextBox360"
-        Me.TextBox360.Size = New System.Drawing.Size(140, 20)
+        Me.TextBox360.Size = New System.Drawing.Size(180, 20)
         Me.TextBox360.TabIndex = 1305
         '
         'TextBox362
         '
-        Me.TextBox362.Location = New System.Drawing.Point(608, 34)
+        Me.TextBox362.Location = New System.Drawing.Point(1105, 672)
         Me.TextBox362.Name = "TextBox362"
-        Me.TextBox362.Size = New System.Drawing.Size(140, 20)
+        Me.TextBox362.Size = New System.Drawing.Size(120, 20)
         Me.TextBox362.TabIndex = 1306
         '
         'TextBox363
         '
-        Me.TextBox363.Location = New System.Drawing.Point(758, 34)
+        Me.TextBox363.Location = New System.Drawing.Point(865, 672)
         Me.TextBox363.Name = "TextBox363"
         Me.TextBox363.Size = New System.Drawing.Size(140, 20)
         Me.TextBox363.TabIndex = 1307
         '
         'DateTimePicker21
         '
-        Me.DateTimePicker21.Location = New System.Drawing.Point(908, 34)
+        Me.DateTimePicker21.Location = New System.Drawing.Point(1295, 672)
         Me.DateTimePicker21.Name = "DateTimePicker21"
-        Me.DateTimePicker21.Size = New System.Drawing.Size(140, 20)
+        Me.DateTimePicker21.Size = New System.Drawing.Size(130, 20)
         Me.DateTimePicker21.TabIndex = 1308
         '
         'CheckBox55
         '
         Me.CheckBox55.AutoSize = True
-        Me.CheckBox55.Location = New System.Drawing.Point(1058, 34)
+        Me.CheckBox55.Location = New System.Drawing.Point(350, 172)
         Me.CheckBox55.Name = "CheckBox55"
+        Me.CheckBox55.AutoCheck = False
+        Me.CheckBox55.Size = New System.Drawing.Size(160, 20)
         Me.CheckBox55.TabIndex = 1309
-        Me.CheckBox55.Text = "CheckBox55"
+        Me.CheckBox55.Text = "Confronto caratteri"
         Me.CheckBox55.UseVisualStyleBackColor = True
         '
         'CheckBox56
         '
         Me.CheckBox56.AutoSize = True
-        Me.CheckBox56.Location = New System.Drawing.Point(1208, 34)
+        Me.CheckBox56.Location = New System.Drawing.Point(520, 172)
         Me.CheckBox56.Name = "CheckBox56"
+        Me.CheckBox56.AutoCheck = False
+        Me.CheckBox56.Size = New System.Drawing.Size(140, 20)
         Me.CheckBox56.TabIndex = 1310
-        Me.CheckBox56.Text = "CheckBox56"
+        Me.CheckBox56.Text = "Confronto byte"
         Me.CheckBox56.UseVisualStyleBackColor = True
         '
         'CheckBox57
         '
         Me.CheckBox57.AutoSize = True
-        Me.CheckBox57.Location = New System.Drawing.Point(1358, 34)
+        Me.CheckBox57.Location = New System.Drawing.Point(220, 172)
         Me.CheckBox57.Name = "CheckBox57"
+        Me.CheckBox57.AutoCheck = False
+        Me.CheckBox57.Size = New System.Drawing.Size(120, 20)
         Me.CheckBox57.TabIndex = 1311
-        Me.CheckBox57.Text = "CheckBox57"
+        Me.CheckBox57.Text = "Leggibilità"
         Me.CheckBox57.UseVisualStyleBackColor = True
         '
         'CheckBox58
         '
         Me.CheckBox58.AutoSize = True
-        Me.CheckBox58.Location = New System.Drawing.Point(1508, 34)
+        Me.CheckBox58.Location = New System.Drawing.Point(13, 672)
         Me.CheckBox58.Name = "CheckBox58"
+        Me.CheckBox58.Size = New System.Drawing.Size(90, 20)
         Me.CheckBox58.TabIndex = 1312
-        Me.CheckBox58.Text = "CheckBox58"
+        Me.CheckBox58.Text = "Cognome"
         Me.CheckBox58.UseVisualStyleBackColor = True
         '
         'CheckBox59
         '
         Me.CheckBox59.AutoSize = True
-        Me.CheckBox59.Location = New System.Drawing.Point(8, 62)
+        Me.CheckBox59.Location = New System.Drawing.Point(245, 672)
         Me.CheckBox59.Name = "CheckBox59"
+        Me.CheckBox59.Size = New System.Drawing.Size(70, 20)
         Me.CheckBox59.TabIndex = 1313
-        Me.CheckBox59.Text = "CheckBox59"
+        Me.CheckBox59.Text = "Nome"
         Me.CheckBox59.UseVisualStyleBackColor = True
         '
         'CheckBox60
         '
         Me.CheckBox60.AutoSize = True
-        Me.CheckBox60.Location = New System.Drawing.Point(158, 62)
+        Me.CheckBox60.Location = New System.Drawing.Point(455, 672)
         Me.CheckBox60.Name = "CheckBox60"
+        Me.CheckBox60.Size = New System.Drawing.Size(110, 20)
         Me.CheckBox60.TabIndex = 1314
-        Me.CheckBox60.Text = "CheckBox60"
+        Me.CheckBox60.Text = "Denominazione"
         Me.CheckBox60.UseVisualStyleBackColor = True
         '
         'CheckBox61
         '
         Me.CheckBox61.AutoSize = True
-        Me.CheckBox61.Location = New System.Drawing.Point(308, 62)
+        Me.CheckBox61.Location = New System.Drawing.Point(1235, 672)
         Me.CheckBox61.Name = "CheckBox61"
+        Me.CheckBox61.Size = New System.Drawing.Size(60, 20)
         Me.CheckBox61.TabIndex = 1315
-        Me.CheckBox61.Text = "CheckBox61"
+        Me.CheckBox61.Text = "Data"
         Me.CheckBox61.UseVisualStyleBackColor = True
         '
         'CheckBox62
         '
         Me.CheckBox62.AutoSize = True
-        Me.CheckBox62.Location = New System.Drawing.Point(458, 62)
+        Me.CheckBox62.Location = New System.Drawing.Point(1015, 672)
         Me.CheckBox62.Name = "CheckBox62"
+        Me.CheckBox62.Size = New System.Drawing.Size(90, 20)
         Me.CheckBox62.TabIndex = 1316
-        Me.CheckBox62.Text = "CheckBox62"
+        Me.CheckBox62.Text = "ID Codice"
         Me.CheckBox62.UseVisualStyleBackColor = True
         '
         'CheckBox63
         '
         Me.CheckBox63.AutoSize = True
-        Me.CheckBox63.Location = New System.Drawing.Point(608, 62)
+        Me.CheckBox63.Location = New System.Drawing.Point(755, 672)
         Me.CheckBox63.Name = "CheckBox63"
+        Me.CheckBox63.Size = New System.Drawing.Size(110, 20)
         Me.CheckBox63.TabIndex = 1317
-        Me.CheckBox63.Text = "CheckBox63"
+        Me.CheckBox63.Text = "Codice Fiscale"
         Me.CheckBox63.UseVisualStyleBackColor = True
         '
         'Button76
         '
-        Me.Button76.Location = New System.Drawing.Point(758, 62)
+        Me.Button76.Location = New System.Drawing.Point(200, 700)
         Me.Button76.Name = "Button76"
-        Me.Button76.Size = New System.Drawing.Size(140, 23)
+        Me.Button76.Size = New System.Drawing.Size(220, 28)
         Me.Button76.TabIndex = 1318
-        Me.Button76.Text = "Button76"
+        Me.Button76.Text = "Verifica Copia in Archivio"
         Me.Button76.UseVisualStyleBackColor = True
         '
         'Button77
         '
-        Me.Button77.Location = New System.Drawing.Point(908, 62)
+        Me.Button77.Location = New System.Drawing.Point(760, 126)
         Me.Button77.Name = "Button77"
-        Me.Button77.Size = New System.Drawing.Size(140, 23)
+        Me.Button77.Size = New System.Drawing.Size(120, 28)
         Me.Button77.TabIndex = 1319
-        Me.Button77.Text = "Button77"
+        Me.Button77.Text = "Seleziona..."
         Me.Button77.UseVisualStyleBackColor = True
         '
         'Button78
         '
-        Me.Button78.Location = New System.Drawing.Point(1058, 62)
+        Me.Button78.Location = New System.Drawing.Point(8, 166)
         Me.Button78.Name = "Button78"
-        Me.Button78.Size = New System.Drawing.Size(140, 23)
+        Me.Button78.Size = New System.Drawing.Size(200, 32)
         Me.Button78.TabIndex = 1320
-        Me.Button78.Text = "Button78"
+        Me.Button78.Text = "CONTROLLA"
         Me.Button78.UseVisualStyleBackColor = True
         '
         'Button79
         '
-        Me.Button79.Location = New System.Drawing.Point(1208, 62)
+        Me.Button79.Location = New System.Drawing.Point(890, 126)
         Me.Button79.Name = "Button79"
-        Me.Button79.Size = New System.Drawing.Size(140, 23)
+        Me.Button79.Size = New System.Drawing.Size(200, 28)
         Me.Button79.TabIndex = 1321
-        Me.Button79.Text = "Button79"
+        Me.Button79.Text = "Copia il File in..."
         Me.Button79.UseVisualStyleBackColor = True
         '
         'Button80
         '
-        Me.Button80.Location = New System.Drawing.Point(1358, 62)
+        Me.Button80.Location = New System.Drawing.Point(8, 236)
         Me.Button80.Name = "Button80"
-        Me.Button80.Size = New System.Drawing.Size(140, 23)
+        Me.Button80.Size = New System.Drawing.Size(240, 28)
         Me.Button80.TabIndex = 1322
-        Me.Button80.Text = "Button80"
+        Me.Button80.Text = "Visualizza File (SdI)"
         Me.Button80.UseVisualStyleBackColor = True
         '
         'Button81
         '
-        Me.Button81.Location = New System.Drawing.Point(1508, 62)
+        Me.Button81.Location = New System.Drawing.Point(430, 700)
         Me.Button81.Name = "Button81"
-        Me.Button81.Size = New System.Drawing.Size(140, 23)
+        Me.Button81.Size = New System.Drawing.Size(260, 28)
         Me.Button81.TabIndex = 1323
-        Me.Button81.Text = "Button81"
+        Me.Button81.Text = "Associa File Firmato dall'Archivio"
         Me.Button81.UseVisualStyleBackColor = True
         '
         'Button82
         '
-        Me.Button82.Location = New System.Drawing.Point(8, 93)
+        Me.Button82.Location = New System.Drawing.Point(260, 236)
         Me.Button82.Name = "Button82"
-        Me.Button82.Size = New System.Drawing.Size(140, 23)
+        Me.Button82.Size = New System.Drawing.Size(240, 28)
         Me.Button82.TabIndex = 1324
-        Me.Button82.Text = "Button82"
+        Me.Button82.Text = "Verifica Firma (SdI)"
         Me.Button82.UseVisualStyleBackColor = True
         '
         'Panel119
         '
         Me.Panel119.Location = New System.Drawing.Point(158, 93)
         Me.Panel119.Name = "Panel119"
+        Me.Panel119.Visible = False
         Me.Panel119.Size = New System.Drawing.Size(140, 40)
         Me.Panel119.TabIndex = 1325
         '
@@ -12509,6 +12540,7 @@ Partial Class FatturePA
         '
         Me.Panel120.Location = New System.Drawing.Point(308, 93)
         Me.Panel120.Name = "Panel120"
+        Me.Panel120.Visible = False
         Me.Panel120.Size = New System.Drawing.Size(140, 40)
         Me.Panel120.TabIndex = 1326
         '
@@ -12516,6 +12548,7 @@ Partial Class FatturePA
         '
         Me.Panel121.Location = New System.Drawing.Point(458, 93)
         Me.Panel121.Name = "Panel121"
+        Me.Panel121.Visible = False
         Me.Panel121.Size = New System.Drawing.Size(140, 40)
         Me.Panel121.TabIndex = 1327
         '
@@ -12523,6 +12556,7 @@ Partial Class FatturePA
         '
         Me.Panel122.Location = New System.Drawing.Point(608, 93)
         Me.Panel122.Name = "Panel122"
+        Me.Panel122.Visible = False
         Me.Panel122.Size = New System.Drawing.Size(140, 40)
         Me.Panel122.TabIndex = 1328
         '
@@ -12531,253 +12565,263 @@ Partial Class FatturePA
         Me.TabPage30.Location = New System.Drawing.Point(4, 22)
         Me.TabPage30.Name = "TabPage30"
         Me.TabPage30.Size = New System.Drawing.Size(1677, 153)
-        Me.TabPage30.Text = "TabPage30"
+        Me.TabPage30.Text = "V E R I F I C A   A R C H I V I O"
         Me.TabPage30.UseVisualStyleBackColor = True
         Me.TabPage30.Padding = New System.Windows.Forms.Padding(3)
         '
         'Label428
         '
         Me.Label428.AutoSize = True
-        Me.Label428.Location = New System.Drawing.Point(8, 6)
+        Me.Label428.Location = New System.Drawing.Point(8, 8)
         Me.Label428.Name = "Label428"
+        Me.Label428.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold)
         Me.Label428.TabIndex = 1329
-        Me.Label428.Text = "Label428"
+        Me.Label428.Text = "PACCHETTI DI ARCHIVIAZIONE (PdA)"
         '
         'Label429
         '
         Me.Label429.AutoSize = True
-        Me.Label429.Location = New System.Drawing.Point(158, 6)
+        Me.Label429.Location = New System.Drawing.Point(8, 38)
         Me.Label429.Name = "Label429"
         Me.Label429.TabIndex = 1330
-        Me.Label429.Text = "Label429"
+        Me.Label429.Text = "ID PdA"
         '
         'Label430
         '
         Me.Label430.AutoSize = True
-        Me.Label430.Location = New System.Drawing.Point(308, 6)
+        Me.Label430.Location = New System.Drawing.Point(280, 38)
         Me.Label430.Name = "Label430"
         Me.Label430.TabIndex = 1331
-        Me.Label430.Text = "Label430"
+        Me.Label430.Text = "Descrizione"
         '
         'Label431
         '
         Me.Label431.AutoSize = True
-        Me.Label431.Location = New System.Drawing.Point(458, 6)
+        Me.Label431.Location = New System.Drawing.Point(690, 38)
         Me.Label431.Name = "Label431"
         Me.Label431.TabIndex = 1332
-        Me.Label431.Text = "Label431"
+        Me.Label431.Text = "N° (doppio clic)"
         '
         'Label433
         '
         Me.Label433.AutoSize = True
-        Me.Label433.Location = New System.Drawing.Point(608, 6)
+        Me.Label433.Location = New System.Drawing.Point(690, 96)
         Me.Label433.Name = "Label433"
         Me.Label433.TabIndex = 1333
-        Me.Label433.Text = "Label433"
+        Me.Label433.Text = "Fattura firmata da inserire (dall'elenco)"
         '
         'Label434
         '
         Me.Label434.AutoSize = True
-        Me.Label434.Location = New System.Drawing.Point(758, 6)
+        Me.Label434.Location = New System.Drawing.Point(8, 254)
         Me.Label434.Name = "Label434"
         Me.Label434.TabIndex = 1334
-        Me.Label434.Text = "Label434"
+        Me.Label434.Text = "File del PdA selezionato"
         '
         'Label435
         '
         Me.Label435.AutoSize = True
-        Me.Label435.Location = New System.Drawing.Point(908, 6)
+        Me.Label435.Location = New System.Drawing.Point(8, 468)
         Me.Label435.Name = "Label435"
         Me.Label435.TabIndex = 1335
-        Me.Label435.Text = "Label435"
+        Me.Label435.Text = "PdA selezionato"
         '
         'Label436
         '
         Me.Label436.AutoSize = True
-        Me.Label436.Location = New System.Drawing.Point(1058, 6)
+        Me.Label436.Location = New System.Drawing.Point(280, 468)
         Me.Label436.Name = "Label436"
         Me.Label436.TabIndex = 1336
-        Me.Label436.Text = "Label436"
+        Me.Label436.Text = "ID del nuovo iPdA"
         '
         'Label437
         '
         Me.Label437.AutoSize = True
-        Me.Label437.Location = New System.Drawing.Point(1208, 6)
+        Me.Label437.Location = New System.Drawing.Point(690, 526)
         Me.Label437.Name = "Label437"
         Me.Label437.TabIndex = 1337
-        Me.Label437.Text = "Label437"
+        Me.Label437.Text = "iPdA selezionato"
         '
         'Label438
         '
         Me.Label438.AutoSize = True
-        Me.Label438.Location = New System.Drawing.Point(1358, 6)
+        Me.Label438.Location = New System.Drawing.Point(8, 504)
         Me.Label438.Name = "Label438"
+        Me.Label438.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold)
         Me.Label438.TabIndex = 1338
-        Me.Label438.Text = "Label438"
+        Me.Label438.Text = "INDICI DEI PACCHETTI (iPdA)"
         '
         'Label439
         '
         Me.Label439.AutoSize = True
-        Me.Label439.Location = New System.Drawing.Point(1508, 6)
+        Me.Label439.Location = New System.Drawing.Point(690, 556)
         Me.Label439.Name = "Label439"
         Me.Label439.TabIndex = 1339
-        Me.Label439.Text = "Label439"
+        Me.Label439.Text = "Soggetto (N° PC)"
         '
         'Label440
         '
         Me.Label440.AutoSize = True
-        Me.Label440.Location = New System.Drawing.Point(8, 31)
+        Me.Label440.Location = New System.Drawing.Point(8, 752)
         Me.Label440.Name = "Label440"
         Me.Label440.TabIndex = 1340
-        Me.Label440.Text = "Label440"
+        Me.Label440.Text = "File dell'iPdA selezionato"
         '
         'Label441
         '
         Me.Label441.AutoSize = True
         Me.Label441.Location = New System.Drawing.Point(158, 31)
         Me.Label441.Name = "Label441"
+        Me.Label441.Visible = False
         Me.Label441.TabIndex = 1341
         Me.Label441.Text = "Label441"
         '
         'TextBox361
         '
-        Me.TextBox361.Location = New System.Drawing.Point(308, 31)
+        Me.TextBox361.Location = New System.Drawing.Point(370, 35)
         Me.TextBox361.Name = "TextBox361"
-        Me.TextBox361.Size = New System.Drawing.Size(140, 20)
+        Me.TextBox361.Size = New System.Drawing.Size(300, 20)
         Me.TextBox361.TabIndex = 1342
         '
         'TextBox364
         '
-        Me.TextBox364.Location = New System.Drawing.Point(458, 31)
+        Me.TextBox364.Location = New System.Drawing.Point(110, 35)
         Me.TextBox364.Name = "TextBox364"
-        Me.TextBox364.Size = New System.Drawing.Size(140, 20)
+        Me.TextBox364.Size = New System.Drawing.Size(150, 20)
         Me.TextBox364.TabIndex = 1343
         '
         'TextBox365
         '
-        Me.TextBox365.Location = New System.Drawing.Point(608, 31)
+        Me.TextBox365.Location = New System.Drawing.Point(760, 114)
         Me.TextBox365.Name = "TextBox365"
-        Me.TextBox365.Size = New System.Drawing.Size(140, 20)
+        Me.TextBox365.ReadOnly = True
+        Me.TextBox365.Size = New System.Drawing.Size(300, 20)
         Me.TextBox365.TabIndex = 1344
         '
         'TextBox366
         '
-        Me.TextBox366.Location = New System.Drawing.Point(758, 31)
+        Me.TextBox366.Location = New System.Drawing.Point(690, 114)
         Me.TextBox366.Name = "TextBox366"
-        Me.TextBox366.Size = New System.Drawing.Size(140, 20)
+        Me.TextBox366.ReadOnly = True
+        Me.TextBox366.Size = New System.Drawing.Size(60, 20)
         Me.TextBox366.TabIndex = 1345
         '
         'TextBox367
         '
-        Me.TextBox367.Location = New System.Drawing.Point(908, 31)
+        Me.TextBox367.Location = New System.Drawing.Point(800, 35)
         Me.TextBox367.Name = "TextBox367"
-        Me.TextBox367.Size = New System.Drawing.Size(140, 20)
+        Me.TextBox367.ReadOnly = True
+        Me.TextBox367.Size = New System.Drawing.Size(60, 20)
         Me.TextBox367.TabIndex = 1346
         '
         'TextBox368
         '
-        Me.TextBox368.Location = New System.Drawing.Point(1058, 31)
+        Me.TextBox368.Location = New System.Drawing.Point(390, 465)
         Me.TextBox368.Name = "TextBox368"
-        Me.TextBox368.Size = New System.Drawing.Size(140, 20)
+        Me.TextBox368.Size = New System.Drawing.Size(80, 20)
         Me.TextBox368.TabIndex = 1347
         '
         'TextBox369
         '
-        Me.TextBox369.Location = New System.Drawing.Point(1208, 31)
+        Me.TextBox369.Location = New System.Drawing.Point(110, 465)
         Me.TextBox369.Name = "TextBox369"
-        Me.TextBox369.Size = New System.Drawing.Size(140, 20)
+        Me.TextBox369.ReadOnly = True
+        Me.TextBox369.Size = New System.Drawing.Size(150, 20)
         Me.TextBox369.TabIndex = 1348
         '
         'TextBox370
         '
-        Me.TextBox370.Location = New System.Drawing.Point(1358, 31)
+        Me.TextBox370.Location = New System.Drawing.Point(800, 553)
         Me.TextBox370.Name = "TextBox370"
-        Me.TextBox370.Size = New System.Drawing.Size(140, 20)
+        Me.TextBox370.ReadOnly = True
+        Me.TextBox370.Size = New System.Drawing.Size(220, 20)
         Me.TextBox370.TabIndex = 1349
         '
         'ComboBox71
         '
         Me.ComboBox71.Location = New System.Drawing.Point(1508, 31)
         Me.ComboBox71.Name = "ComboBox71"
+        Me.ComboBox71.Visible = False
         Me.ComboBox71.Size = New System.Drawing.Size(140, 21)
         Me.ComboBox71.TabIndex = 1350
         '
         'Button83
         '
-        Me.Button83.Location = New System.Drawing.Point(8, 60)
+        Me.Button83.Location = New System.Drawing.Point(322, 64)
         Me.Button83.Name = "Button83"
-        Me.Button83.Size = New System.Drawing.Size(140, 23)
+        Me.Button83.Size = New System.Drawing.Size(150, 26)
         Me.Button83.TabIndex = 1351
-        Me.Button83.Text = "Button83"
+        Me.Button83.Text = "Elimina PdA"
         Me.Button83.UseVisualStyleBackColor = True
         '
         'Button84
         '
-        Me.Button84.Location = New System.Drawing.Point(158, 60)
+        Me.Button84.Location = New System.Drawing.Point(690, 272)
         Me.Button84.Name = "Button84"
-        Me.Button84.Size = New System.Drawing.Size(140, 23)
+        Me.Button84.Size = New System.Drawing.Size(220, 26)
         Me.Button84.TabIndex = 1352
-        Me.Button84.Text = "Button84"
+        Me.Button84.Text = "Rimuovi File dal PdA"
         Me.Button84.UseVisualStyleBackColor = True
         '
         'Button85
         '
-        Me.Button85.Location = New System.Drawing.Point(308, 60)
+        Me.Button85.Location = New System.Drawing.Point(165, 64)
         Me.Button85.Name = "Button85"
-        Me.Button85.Size = New System.Drawing.Size(140, 23)
+        Me.Button85.Size = New System.Drawing.Size(150, 26)
         Me.Button85.TabIndex = 1353
-        Me.Button85.Text = "Button85"
+        Me.Button85.Text = "Modifica PdA"
         Me.Button85.UseVisualStyleBackColor = True
         '
         'Button86
         '
-        Me.Button86.Location = New System.Drawing.Point(458, 60)
+        Me.Button86.Location = New System.Drawing.Point(690, 140)
         Me.Button86.Name = "Button86"
-        Me.Button86.Size = New System.Drawing.Size(140, 23)
+        Me.Button86.Size = New System.Drawing.Size(220, 26)
         Me.Button86.TabIndex = 1354
-        Me.Button86.Text = "Button86"
+        Me.Button86.Text = "Inserisci File nel PdA"
         Me.Button86.UseVisualStyleBackColor = True
         '
         'Button87
         '
-        Me.Button87.Location = New System.Drawing.Point(608, 60)
+        Me.Button87.Location = New System.Drawing.Point(480, 462)
         Me.Button87.Name = "Button87"
-        Me.Button87.Size = New System.Drawing.Size(140, 23)
+        Me.Button87.Size = New System.Drawing.Size(250, 26)
         Me.Button87.TabIndex = 1355
-        Me.Button87.Text = "Button87"
+        Me.Button87.Text = "Chiudi PdA e genera l'iPdA"
         Me.Button87.UseVisualStyleBackColor = True
         '
         'Button90
         '
-        Me.Button90.Location = New System.Drawing.Point(758, 60)
+        Me.Button90.Location = New System.Drawing.Point(1100, 126)
         Me.Button90.Name = "Button90"
-        Me.Button90.Size = New System.Drawing.Size(140, 23)
+        Me.Button90.Size = New System.Drawing.Size(240, 28)
         Me.Button90.TabIndex = 1356
-        Me.Button90.Text = "Button90"
+        Me.Button90.Text = "Calcola Impronta (hash) del File"
         Me.Button90.UseVisualStyleBackColor = True
         '
         'Button91
         '
-        Me.Button91.Location = New System.Drawing.Point(908, 60)
+        Me.Button91.Location = New System.Drawing.Point(8, 428)
         Me.Button91.Name = "Button91"
-        Me.Button91.Size = New System.Drawing.Size(140, 23)
+        Me.Button91.Size = New System.Drawing.Size(150, 26)
         Me.Button91.TabIndex = 1357
-        Me.Button91.Text = "Button91"
+        Me.Button91.Text = "Zippa PdA"
         Me.Button91.UseVisualStyleBackColor = True
         '
         'Button92
         '
-        Me.Button92.Location = New System.Drawing.Point(1058, 60)
+        Me.Button92.Location = New System.Drawing.Point(8, 64)
         Me.Button92.Name = "Button92"
-        Me.Button92.Size = New System.Drawing.Size(140, 23)
+        Me.Button92.Size = New System.Drawing.Size(150, 26)
         Me.Button92.TabIndex = 1358
-        Me.Button92.Text = "Button92"
+        Me.Button92.Text = "Crea PdA"
         Me.Button92.UseVisualStyleBackColor = True
         '
         'Button93
         '
         Me.Button93.Location = New System.Drawing.Point(1208, 60)
         Me.Button93.Name = "Button93"
+        Me.Button93.Visible = False
         Me.Button93.Size = New System.Drawing.Size(140, 23)
         Me.Button93.TabIndex = 1359
         Me.Button93.Text = "Button93"
@@ -12787,6 +12831,7 @@ Partial Class FatturePA
         '
         Me.Button94.Location = New System.Drawing.Point(1358, 60)
         Me.Button94.Name = "Button94"
+        Me.Button94.Visible = False
         Me.Button94.Size = New System.Drawing.Size(140, 23)
         Me.Button94.TabIndex = 1360
         Me.Button94.Text = "Button94"
@@ -12796,6 +12841,7 @@ Partial Class FatturePA
         '
         Me.Button95.Location = New System.Drawing.Point(1508, 60)
         Me.Button95.Name = "Button95"
+        Me.Button95.Visible = False
         Me.Button95.Size = New System.Drawing.Size(140, 23)
         Me.Button95.TabIndex = 1361
         Me.Button95.Text = "Button95"
@@ -12805,6 +12851,7 @@ Partial Class FatturePA
         '
         Me.Button96.Location = New System.Drawing.Point(8, 91)
         Me.Button96.Name = "Button96"
+        Me.Button96.Visible = False
         Me.Button96.Size = New System.Drawing.Size(140, 23)
         Me.Button96.TabIndex = 1362
         Me.Button96.Text = "Button96"
@@ -12814,6 +12861,7 @@ Partial Class FatturePA
         '
         Me.Button97.Location = New System.Drawing.Point(158, 91)
         Me.Button97.Name = "Button97"
+        Me.Button97.Visible = False
         Me.Button97.Size = New System.Drawing.Size(140, 23)
         Me.Button97.TabIndex = 1363
         Me.Button97.Text = "Button97"
@@ -12823,6 +12871,7 @@ Partial Class FatturePA
         '
         Me.Button98.Location = New System.Drawing.Point(308, 91)
         Me.Button98.Name = "Button98"
+        Me.Button98.Visible = False
         Me.Button98.Size = New System.Drawing.Size(140, 23)
         Me.Button98.TabIndex = 1364
         Me.Button98.Text = "Button98"
@@ -12832,6 +12881,7 @@ Partial Class FatturePA
         '
         Me.Button99.Location = New System.Drawing.Point(458, 91)
         Me.Button99.Name = "Button99"
+        Me.Button99.Visible = False
         Me.Button99.Size = New System.Drawing.Size(140, 23)
         Me.Button99.TabIndex = 1365
         Me.Button99.Text = "Button99"
@@ -12841,6 +12891,7 @@ Partial Class FatturePA
         '
         Me.PictureBox2.Location = New System.Drawing.Point(608, 91)
         Me.PictureBox2.Name = "PictureBox2"
+        Me.PictureBox2.Visible = False
         Me.PictureBox2.Size = New System.Drawing.Size(32, 32)
         Me.PictureBox2.TabIndex = 1366
         Me.PictureBox2.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
@@ -12849,6 +12900,7 @@ Partial Class FatturePA
         '
         Me.PictureBox3.Location = New System.Drawing.Point(758, 91)
         Me.PictureBox3.Name = "PictureBox3"
+        Me.PictureBox3.Visible = False
         Me.PictureBox3.Size = New System.Drawing.Size(32, 32)
         Me.PictureBox3.TabIndex = 1367
         Me.PictureBox3.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
@@ -12857,6 +12909,7 @@ Partial Class FatturePA
         '
         Me.PictureBox4.Location = New System.Drawing.Point(908, 91)
         Me.PictureBox4.Name = "PictureBox4"
+        Me.PictureBox4.Visible = False
         Me.PictureBox4.Size = New System.Drawing.Size(32, 32)
         Me.PictureBox4.TabIndex = 1368
         Me.PictureBox4.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
@@ -12865,6 +12918,7 @@ Partial Class FatturePA
         '
         Me.PictureBox5.Location = New System.Drawing.Point(1058, 91)
         Me.PictureBox5.Name = "PictureBox5"
+        Me.PictureBox5.Visible = False
         Me.PictureBox5.Size = New System.Drawing.Size(32, 32)
         Me.PictureBox5.TabIndex = 1369
         Me.PictureBox5.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
@@ -12873,6 +12927,7 @@ Partial Class FatturePA
         '
         Me.Panel123.Location = New System.Drawing.Point(1208, 91)
         Me.Panel123.Name = "Panel123"
+        Me.Panel123.Visible = False
         Me.Panel123.Size = New System.Drawing.Size(140, 40)
         Me.Panel123.TabIndex = 1370
         '
@@ -12880,6 +12935,7 @@ Partial Class FatturePA
         '
         Me.Panel125.Location = New System.Drawing.Point(1358, 91)
         Me.Panel125.Name = "Panel125"
+        Me.Panel125.Visible = False
         Me.Panel125.Size = New System.Drawing.Size(140, 40)
         Me.Panel125.TabIndex = 1371
         '
@@ -12887,6 +12943,7 @@ Partial Class FatturePA
         '
         Me.Panel126.Location = New System.Drawing.Point(1508, 91)
         Me.Panel126.Name = "Panel126"
+        Me.Panel126.Visible = False
         Me.Panel126.Size = New System.Drawing.Size(140, 40)
         Me.Panel126.TabIndex = 1372
         '
@@ -12894,6 +12951,7 @@ Partial Class FatturePA
         '
         Me.Panel127.Location = New System.Drawing.Point(8, 139)
         Me.Panel127.Name = "Panel127"
+        Me.Panel127.Visible = False
         Me.Panel127.Size = New System.Drawing.Size(140, 40)
         Me.Panel127.TabIndex = 1373
         '
@@ -12901,6 +12959,7 @@ Partial Class FatturePA
         '
         Me.Panel128.Location = New System.Drawing.Point(158, 139)
         Me.Panel128.Name = "Panel128"
+        Me.Panel128.Visible = False
         Me.Panel128.Size = New System.Drawing.Size(140, 40)
         Me.Panel128.TabIndex = 1374
         '
@@ -12908,61 +12967,65 @@ Partial Class FatturePA
         '
         Me.ToolStripContainer1.Location = New System.Drawing.Point(308, 139)
         Me.ToolStripContainer1.Name = "ToolStripContainer1"
+        Me.ToolStripContainer1.Visible = False
         Me.ToolStripContainer1.Size = New System.Drawing.Size(140, 40)
         Me.ToolStripContainer1.TabIndex = 1375
         '
         'DataGridView24
         '
-        Me.DataGridView24.Location = New System.Drawing.Point(8, 187)
+        Me.DataGridView24.Location = New System.Drawing.Point(8, 96)
         Me.DataGridView24.Name = "DataGridView24"
-        Me.DataGridView24.Size = New System.Drawing.Size(1661, 150)
+        Me.DataGridView24.Size = New System.Drawing.Size(660, 150)
         Me.DataGridView24.TabIndex = 1376
         Me.DataGridView24.AllowUserToAddRows = False
         Me.DataGridView24.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.Column110, Me.Column111, Me.Column112, Me.DataGridViewTextBoxColumn115})
         '
         'DataGridView25
         '
-        Me.DataGridView25.Location = New System.Drawing.Point(8, 345)
+        Me.DataGridView25.Location = New System.Drawing.Point(8, 272)
         Me.DataGridView25.Name = "DataGridView25"
-        Me.DataGridView25.Size = New System.Drawing.Size(1661, 150)
+        Me.DataGridView25.Size = New System.Drawing.Size(660, 120)
         Me.DataGridView25.TabIndex = 1377
         Me.DataGridView25.AllowUserToAddRows = False
         Me.DataGridView25.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.DataGridViewTextBoxColumn116, Me.DataGridViewTextBoxColumn117, Me.DataGridViewTextBoxColumn118})
         '
         'DataGridView26
         '
-        Me.DataGridView26.Location = New System.Drawing.Point(8, 503)
+        Me.DataGridView26.Location = New System.Drawing.Point(8, 526)
         Me.DataGridView26.Name = "DataGridView26"
-        Me.DataGridView26.Size = New System.Drawing.Size(1661, 150)
+        Me.DataGridView26.Size = New System.Drawing.Size(660, 150)
         Me.DataGridView26.TabIndex = 1378
         Me.DataGridView26.AllowUserToAddRows = False
         Me.DataGridView26.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.DataGridViewTextBoxColumn119, Me.DataGridViewTextBoxColumn120, Me.DataGridViewTextBoxColumn121, Me.DataGridViewTextBoxColumn122})
         '
         'DataGridView27
         '
-        Me.DataGridView27.Location = New System.Drawing.Point(8, 661)
+        Me.DataGridView27.Location = New System.Drawing.Point(8, 770)
         Me.DataGridView27.Name = "DataGridView27"
-        Me.DataGridView27.Size = New System.Drawing.Size(1661, 150)
+        Me.DataGridView27.Size = New System.Drawing.Size(660, 120)
         Me.DataGridView27.TabIndex = 1379
         Me.DataGridView27.AllowUserToAddRows = False
         Me.DataGridView27.ColumnCount = 3
+        Me.DataGridView27.Columns(0).HeaderText = "N° iPdA"
+        Me.DataGridView27.Columns(1).HeaderText = "Percorso"
+        Me.DataGridView27.Columns(2).HeaderText = "File"
         '
         'TabPage31
         '
         Me.TabPage31.Location = New System.Drawing.Point(4, 22)
         Me.TabPage31.Name = "TabPage31"
         Me.TabPage31.Size = New System.Drawing.Size(1677, 831)
-        Me.TabPage31.Text = "TabPage31"
+        Me.TabPage31.Text = "C O N S E R V A Z I O N E   ( P d A  /  i P d A )"
         Me.TabPage31.UseVisualStyleBackColor = True
         Me.TabPage31.Padding = New System.Windows.Forms.Padding(3)
         '
         'Button74
         '
-        Me.Button74.Location = New System.Drawing.Point(8, 629)
+        Me.Button74.Location = New System.Drawing.Point(930, 700)
         Me.Button74.Name = "Button74"
-        Me.Button74.Size = New System.Drawing.Size(140, 23)
+        Me.Button74.Size = New System.Drawing.Size(28, 28)
         Me.Button74.TabIndex = 1380
-        Me.Button74.Text = "Button74"
+        Me.Button74.Text = "?"
         Me.Button74.UseVisualStyleBackColor = True
         '
         'Label432
@@ -12970,31 +13033,34 @@ Partial Class FatturePA
         Me.Label432.AutoSize = True
         Me.Label432.Location = New System.Drawing.Point(8, 956)
         Me.Label432.Name = "Label432"
+        Me.Label432.Visible = False
         Me.Label432.TabIndex = 1381
         Me.Label432.Text = "Label432"
         '
         'CheckBox64
         '
         Me.CheckBox64.AutoSize = True
-        Me.CheckBox64.Location = New System.Drawing.Point(158, 956)
+        Me.CheckBox64.Location = New System.Drawing.Point(1435, 672)
         Me.CheckBox64.Name = "CheckBox64"
+        Me.CheckBox64.Size = New System.Drawing.Size(120, 20)
         Me.CheckBox64.TabIndex = 1382
-        Me.CheckBox64.Text = "CheckBox64"
+        Me.CheckBox64.Text = "Solo Archiviate"
         Me.CheckBox64.UseVisualStyleBackColor = True
         '
         'Button88
         '
-        Me.Button88.Location = New System.Drawing.Point(308, 956)
+        Me.Button88.Location = New System.Drawing.Point(700, 700)
         Me.Button88.Name = "Button88"
-        Me.Button88.Size = New System.Drawing.Size(140, 23)
+        Me.Button88.Size = New System.Drawing.Size(220, 28)
         Me.Button88.TabIndex = 1383
-        Me.Button88.Text = "Button88"
+        Me.Button88.Text = "Inserisci nel PdA"
         Me.Button88.UseVisualStyleBackColor = True
         '
         'Button89
         '
         Me.Button89.Location = New System.Drawing.Point(458, 956)
         Me.Button89.Name = "Button89"
+        Me.Button89.Visible = False
         Me.Button89.Size = New System.Drawing.Size(140, 23)
         Me.Button89.TabIndex = 1384
         Me.Button89.Text = "Button89"
@@ -13004,6 +13070,7 @@ Partial Class FatturePA
         '
         Me.Panel124.Location = New System.Drawing.Point(608, 956)
         Me.Panel124.Name = "Panel124"
+        Me.Panel124.Visible = False
         Me.Panel124.Size = New System.Drawing.Size(140, 40)
         Me.Panel124.TabIndex = 1385
         '
@@ -13012,6 +13079,7 @@ Partial Class FatturePA
         Me.Label442.AutoSize = True
         Me.Label442.Location = New System.Drawing.Point(12, 1362)
         Me.Label442.Name = "Label442"
+        Me.Label442.Visible = False
         Me.Label442.TabIndex = 1386
         Me.Label442.Text = "Label442"
         '
@@ -13020,6 +13088,7 @@ Partial Class FatturePA
         Me.Label443.AutoSize = True
         Me.Label443.Location = New System.Drawing.Point(162, 1362)
         Me.Label443.Name = "Label443"
+        Me.Label443.Visible = False
         Me.Label443.TabIndex = 1387
         Me.Label443.Text = "Label443"
         '
@@ -13028,6 +13097,7 @@ Partial Class FatturePA
         Me.Label444.AutoSize = True
         Me.Label444.Location = New System.Drawing.Point(312, 1362)
         Me.Label444.Name = "Label444"
+        Me.Label444.Visible = False
         Me.Label444.TabIndex = 1388
         Me.Label444.Text = "Label444"
         '
@@ -13036,214 +13106,235 @@ Partial Class FatturePA
         Me.Label445.AutoSize = True
         Me.Label445.Location = New System.Drawing.Point(462, 1362)
         Me.Label445.Name = "Label445"
+        Me.Label445.Visible = False
         Me.Label445.TabIndex = 1389
         Me.Label445.Text = "Label445"
         '
         'TextBox371
         '
-        Me.TextBox371.Location = New System.Drawing.Point(612, 1362)
+        Me.TextBox371.Location = New System.Drawing.Point(800, 523)
         Me.TextBox371.Name = "TextBox371"
-        Me.TextBox371.Size = New System.Drawing.Size(140, 20)
+        Me.TextBox371.ReadOnly = True
+        Me.TextBox371.Size = New System.Drawing.Size(150, 20)
         Me.TextBox371.TabIndex = 1390
         '
         'TextBox372
         '
         Me.TextBox372.Location = New System.Drawing.Point(762, 1362)
         Me.TextBox372.Name = "TextBox372"
+        Me.TextBox372.Visible = False
         Me.TextBox372.Size = New System.Drawing.Size(140, 20)
         Me.TextBox372.TabIndex = 1391
         '
         'TextBox373
         '
-        Me.TextBox373.Location = New System.Drawing.Point(912, 1362)
+        Me.TextBox373.Location = New System.Drawing.Point(960, 523)
         Me.TextBox373.Name = "TextBox373"
-        Me.TextBox373.Size = New System.Drawing.Size(140, 20)
+        Me.TextBox373.ReadOnly = True
+        Me.TextBox373.Size = New System.Drawing.Size(60, 20)
         Me.TextBox373.TabIndex = 1392
         '
         'CheckBox65
         '
         Me.CheckBox65.AutoSize = True
-        Me.CheckBox65.Location = New System.Drawing.Point(1062, 1362)
+        Me.CheckBox65.Location = New System.Drawing.Point(8, 402)
         Me.CheckBox65.Name = "CheckBox65"
+        Me.CheckBox65.AutoCheck = False
+        Me.CheckBox65.Size = New System.Drawing.Size(90, 20)
         Me.CheckBox65.TabIndex = 1393
-        Me.CheckBox65.Text = "CheckBox65"
+        Me.CheckBox65.Text = "Zippato"
         Me.CheckBox65.UseVisualStyleBackColor = True
         '
         'CheckBox66
         '
         Me.CheckBox66.AutoSize = True
-        Me.CheckBox66.Location = New System.Drawing.Point(1212, 1362)
+        Me.CheckBox66.Location = New System.Drawing.Point(100, 402)
         Me.CheckBox66.Name = "CheckBox66"
+        Me.CheckBox66.AutoCheck = False
+        Me.CheckBox66.Size = New System.Drawing.Size(90, 20)
         Me.CheckBox66.TabIndex = 1394
-        Me.CheckBox66.Text = "CheckBox66"
+        Me.CheckBox66.Text = "Firmato"
         Me.CheckBox66.UseVisualStyleBackColor = True
         '
         'CheckBox67
         '
         Me.CheckBox67.AutoSize = True
-        Me.CheckBox67.Location = New System.Drawing.Point(1362, 1362)
+        Me.CheckBox67.Location = New System.Drawing.Point(192, 402)
         Me.CheckBox67.Name = "CheckBox67"
+        Me.CheckBox67.AutoCheck = False
+        Me.CheckBox67.Size = New System.Drawing.Size(90, 20)
         Me.CheckBox67.TabIndex = 1395
-        Me.CheckBox67.Text = "CheckBox67"
+        Me.CheckBox67.Text = "Marcato"
         Me.CheckBox67.UseVisualStyleBackColor = True
         '
         'CheckBox68
         '
         Me.CheckBox68.AutoSize = True
-        Me.CheckBox68.Location = New System.Drawing.Point(1512, 1362)
+        Me.CheckBox68.Location = New System.Drawing.Point(284, 402)
         Me.CheckBox68.Name = "CheckBox68"
+        Me.CheckBox68.AutoCheck = False
+        Me.CheckBox68.Size = New System.Drawing.Size(100, 20)
         Me.CheckBox68.TabIndex = 1396
-        Me.CheckBox68.Text = "CheckBox68"
+        Me.CheckBox68.Text = "Archiviato"
         Me.CheckBox68.UseVisualStyleBackColor = True
         '
         'CheckBox69
         '
         Me.CheckBox69.AutoSize = True
-        Me.CheckBox69.Location = New System.Drawing.Point(12, 1390)
+        Me.CheckBox69.Location = New System.Drawing.Point(386, 402)
         Me.CheckBox69.Name = "CheckBox69"
+        Me.CheckBox69.AutoCheck = False
+        Me.CheckBox69.Size = New System.Drawing.Size(90, 20)
         Me.CheckBox69.TabIndex = 1397
-        Me.CheckBox69.Text = "CheckBox69"
+        Me.CheckBox69.Text = "Chiuso"
         Me.CheckBox69.UseVisualStyleBackColor = True
         '
         'CheckBox70
         '
         Me.CheckBox70.AutoSize = True
-        Me.CheckBox70.Location = New System.Drawing.Point(162, 1390)
+        Me.CheckBox70.Location = New System.Drawing.Point(690, 586)
         Me.CheckBox70.Name = "CheckBox70"
+        Me.CheckBox70.AutoCheck = False
+        Me.CheckBox70.Size = New System.Drawing.Size(90, 20)
         Me.CheckBox70.TabIndex = 1398
-        Me.CheckBox70.Text = "CheckBox70"
+        Me.CheckBox70.Text = "Firmato"
         Me.CheckBox70.UseVisualStyleBackColor = True
         '
         'CheckBox71
         '
         Me.CheckBox71.AutoSize = True
-        Me.CheckBox71.Location = New System.Drawing.Point(312, 1390)
+        Me.CheckBox71.Location = New System.Drawing.Point(782, 586)
         Me.CheckBox71.Name = "CheckBox71"
+        Me.CheckBox71.AutoCheck = False
+        Me.CheckBox71.Size = New System.Drawing.Size(90, 20)
         Me.CheckBox71.TabIndex = 1399
-        Me.CheckBox71.Text = "CheckBox71"
+        Me.CheckBox71.Text = "Marcato"
         Me.CheckBox71.UseVisualStyleBackColor = True
         '
         'CheckBox72
         '
         Me.CheckBox72.AutoSize = True
-        Me.CheckBox72.Location = New System.Drawing.Point(462, 1390)
+        Me.CheckBox72.Location = New System.Drawing.Point(874, 586)
         Me.CheckBox72.Name = "CheckBox72"
+        Me.CheckBox72.AutoCheck = False
+        Me.CheckBox72.Size = New System.Drawing.Size(100, 20)
         Me.CheckBox72.TabIndex = 1400
-        Me.CheckBox72.Text = "CheckBox72"
+        Me.CheckBox72.Text = "Archiviato"
         Me.CheckBox72.UseVisualStyleBackColor = True
         '
         'Button100
         '
-        Me.Button100.Location = New System.Drawing.Point(612, 1390)
+        Me.Button100.Location = New System.Drawing.Point(165, 428)
         Me.Button100.Name = "Button100"
-        Me.Button100.Size = New System.Drawing.Size(140, 23)
+        Me.Button100.Size = New System.Drawing.Size(150, 26)
         Me.Button100.TabIndex = 1401
-        Me.Button100.Text = "Button100"
+        Me.Button100.Text = "Firma PdA"
         Me.Button100.UseVisualStyleBackColor = True
         '
         'Button101
         '
-        Me.Button101.Location = New System.Drawing.Point(762, 1390)
+        Me.Button101.Location = New System.Drawing.Point(322, 428)
         Me.Button101.Name = "Button101"
-        Me.Button101.Size = New System.Drawing.Size(140, 23)
+        Me.Button101.Size = New System.Drawing.Size(150, 26)
         Me.Button101.TabIndex = 1402
-        Me.Button101.Text = "Button101"
+        Me.Button101.Text = "Marca PdA"
         Me.Button101.UseVisualStyleBackColor = True
         '
         'Button102
         '
-        Me.Button102.Location = New System.Drawing.Point(912, 1390)
+        Me.Button102.Location = New System.Drawing.Point(479, 428)
         Me.Button102.Name = "Button102"
-        Me.Button102.Size = New System.Drawing.Size(140, 23)
+        Me.Button102.Size = New System.Drawing.Size(150, 26)
         Me.Button102.TabIndex = 1403
-        Me.Button102.Text = "Button102"
+        Me.Button102.Text = "Archivia PdA"
         Me.Button102.UseVisualStyleBackColor = True
         '
         'Button103
         '
-        Me.Button103.Location = New System.Drawing.Point(1062, 1390)
+        Me.Button103.Location = New System.Drawing.Point(8, 716)
         Me.Button103.Name = "Button103"
-        Me.Button103.Size = New System.Drawing.Size(140, 23)
+        Me.Button103.Size = New System.Drawing.Size(200, 26)
         Me.Button103.TabIndex = 1404
-        Me.Button103.Text = "Button103"
+        Me.Button103.Text = "Annulla Chiusura PdA"
         Me.Button103.UseVisualStyleBackColor = True
         '
         'Button104
         '
-        Me.Button104.Location = New System.Drawing.Point(1212, 1390)
+        Me.Button104.Location = New System.Drawing.Point(215, 716)
         Me.Button104.Name = "Button104"
-        Me.Button104.Size = New System.Drawing.Size(140, 23)
+        Me.Button104.Size = New System.Drawing.Size(200, 26)
         Me.Button104.TabIndex = 1405
-        Me.Button104.Text = "Button104"
+        Me.Button104.Text = "Annulla Firma iPdA"
         Me.Button104.UseVisualStyleBackColor = True
         '
         'Button105
         '
-        Me.Button105.Location = New System.Drawing.Point(1362, 1390)
+        Me.Button105.Location = New System.Drawing.Point(422, 716)
         Me.Button105.Name = "Button105"
-        Me.Button105.Size = New System.Drawing.Size(140, 23)
+        Me.Button105.Size = New System.Drawing.Size(200, 26)
         Me.Button105.TabIndex = 1406
-        Me.Button105.Text = "Button105"
+        Me.Button105.Text = "Annulla Marca iPdA"
         Me.Button105.UseVisualStyleBackColor = True
         '
         'Button106
         '
-        Me.Button106.Location = New System.Drawing.Point(1512, 1390)
+        Me.Button106.Location = New System.Drawing.Point(629, 716)
         Me.Button106.Name = "Button106"
-        Me.Button106.Size = New System.Drawing.Size(140, 23)
+        Me.Button106.Size = New System.Drawing.Size(220, 26)
         Me.Button106.TabIndex = 1407
-        Me.Button106.Text = "Button106"
+        Me.Button106.Text = "Annulla Archiviazione iPdA"
         Me.Button106.UseVisualStyleBackColor = True
         '
         'Button107
         '
-        Me.Button107.Location = New System.Drawing.Point(12, 1421)
+        Me.Button107.Location = New System.Drawing.Point(8, 684)
         Me.Button107.Name = "Button107"
-        Me.Button107.Size = New System.Drawing.Size(140, 23)
+        Me.Button107.Size = New System.Drawing.Size(160, 26)
         Me.Button107.TabIndex = 1408
-        Me.Button107.Text = "Button107"
+        Me.Button107.Text = "Esporta XML iPdA"
         Me.Button107.UseVisualStyleBackColor = True
         '
         'Button108
         '
-        Me.Button108.Location = New System.Drawing.Point(162, 1421)
+        Me.Button108.Location = New System.Drawing.Point(175, 684)
         Me.Button108.Name = "Button108"
-        Me.Button108.Size = New System.Drawing.Size(140, 23)
+        Me.Button108.Size = New System.Drawing.Size(160, 26)
         Me.Button108.TabIndex = 1409
-        Me.Button108.Text = "Button108"
+        Me.Button108.Text = "Firma iPdA"
         Me.Button108.UseVisualStyleBackColor = True
         '
         'Button109
         '
-        Me.Button109.Location = New System.Drawing.Point(312, 1421)
+        Me.Button109.Location = New System.Drawing.Point(342, 684)
         Me.Button109.Name = "Button109"
-        Me.Button109.Size = New System.Drawing.Size(140, 23)
+        Me.Button109.Size = New System.Drawing.Size(160, 26)
         Me.Button109.TabIndex = 1410
-        Me.Button109.Text = "Button109"
+        Me.Button109.Text = "Marca iPdA"
         Me.Button109.UseVisualStyleBackColor = True
         '
         'Button110
         '
-        Me.Button110.Location = New System.Drawing.Point(462, 1421)
+        Me.Button110.Location = New System.Drawing.Point(509, 684)
         Me.Button110.Name = "Button110"
-        Me.Button110.Size = New System.Drawing.Size(140, 23)
+        Me.Button110.Size = New System.Drawing.Size(200, 26)
         Me.Button110.TabIndex = 1411
-        Me.Button110.Text = "Button110"
+        Me.Button110.Text = "Impronta File dell'iPdA"
         Me.Button110.UseVisualStyleBackColor = True
         '
         'Button111
         '
-        Me.Button111.Location = New System.Drawing.Point(612, 1421)
+        Me.Button111.Location = New System.Drawing.Point(716, 684)
         Me.Button111.Name = "Button111"
-        Me.Button111.Size = New System.Drawing.Size(140, 23)
+        Me.Button111.Size = New System.Drawing.Size(160, 26)
         Me.Button111.TabIndex = 1412
-        Me.Button111.Text = "Button111"
+        Me.Button111.Text = "Zippa iPdA"
         Me.Button111.UseVisualStyleBackColor = True
         '
         'Panel129
         '
         Me.Panel129.Location = New System.Drawing.Point(762, 1421)
         Me.Panel129.Name = "Panel129"
+        Me.Panel129.Visible = False
         Me.Panel129.Size = New System.Drawing.Size(140, 40)
         Me.Panel129.TabIndex = 1413
         '
@@ -13251,6 +13342,7 @@ Partial Class FatturePA
         '
         Me.Panel130.Location = New System.Drawing.Point(912, 1421)
         Me.Panel130.Name = "Panel130"
+        Me.Panel130.Visible = False
         Me.Panel130.Size = New System.Drawing.Size(140, 40)
         Me.Panel130.TabIndex = 1414
         '
@@ -13269,117 +13361,138 @@ Partial Class FatturePA
         '
         'Column107
         '
-        Me.Column107.HeaderText = "Column107"
+        Me.Column107.HeaderText = "Archivio"
         Me.Column107.Name = "Column107"
         '
         'Column108
         '
-        Me.Column108.HeaderText = "Column108"
+        Me.Column108.HeaderText = "Ultimo Controllo"
         Me.Column108.Name = "Column108"
         '
         'Column109
         '
         Me.Column109.HeaderText = "Column109"
         Me.Column109.Name = "Column109"
+        Me.Column109.Visible = False
         '
         'Column110
         '
-        Me.Column110.HeaderText = "Column110"
+        Me.Column110.HeaderText = "N°"
         Me.Column110.Name = "Column110"
         '
         'Column111
         '
-        Me.Column111.HeaderText = "Column111"
+        Me.Column111.HeaderText = "ID PdA"
         Me.Column111.Name = "Column111"
         '
         'Column112
         '
-        Me.Column112.HeaderText = "Column112"
+        Me.Column112.HeaderText = "Descrizione"
         Me.Column112.Name = "Column112"
         '
         'DataGridViewTextBoxColumn112
         '
         Me.DataGridViewTextBoxColumn112.HeaderText = "DataGridViewTextBoxColumn112"
         Me.DataGridViewTextBoxColumn112.Name = "DataGridViewTextBoxColumn112"
+        Me.DataGridViewTextBoxColumn112.Visible = False
         '
         'DataGridViewTextBoxColumn113
         '
         Me.DataGridViewTextBoxColumn113.HeaderText = "DataGridViewTextBoxColumn113"
         Me.DataGridViewTextBoxColumn113.Name = "DataGridViewTextBoxColumn113"
+        Me.DataGridViewTextBoxColumn113.Visible = False
         '
         'DataGridViewTextBoxColumn114
         '
         Me.DataGridViewTextBoxColumn114.HeaderText = "DataGridViewTextBoxColumn114"
         Me.DataGridViewTextBoxColumn114.Name = "DataGridViewTextBoxColumn114"
+        Me.DataGridViewTextBoxColumn114.Visible = False
         '
         'DataGridViewTextBoxColumn115
         '
-        Me.DataGridViewTextBoxColumn115.HeaderText = "DataGridViewTextBoxColumn115"
+        Me.DataGridViewTextBoxColumn115.HeaderText = "Chiuso"
         Me.DataGridViewTextBoxColumn115.Name = "DataGridViewTextBoxColumn115"
         '
         'DataGridViewTextBoxColumn116
         '
-        Me.DataGridViewTextBoxColumn116.HeaderText = "DataGridViewTextBoxColumn116"
+        Me.DataGridViewTextBoxColumn116.HeaderText = "ID"
         Me.DataGridViewTextBoxColumn116.Name = "DataGridViewTextBoxColumn116"
         '
         'DataGridViewTextBoxColumn117
         '
-        Me.DataGridViewTextBoxColumn117.HeaderText = "DataGridViewTextBoxColumn117"
+        Me.DataGridViewTextBoxColumn117.HeaderText = "PdA"
         Me.DataGridViewTextBoxColumn117.Name = "DataGridViewTextBoxColumn117"
         '
         'DataGridViewTextBoxColumn118
         '
-        Me.DataGridViewTextBoxColumn118.HeaderText = "DataGridViewTextBoxColumn118"
+        Me.DataGridViewTextBoxColumn118.HeaderText = "File"
         Me.DataGridViewTextBoxColumn118.Name = "DataGridViewTextBoxColumn118"
         '
         'DataGridViewTextBoxColumn119
         '
-        Me.DataGridViewTextBoxColumn119.HeaderText = "DataGridViewTextBoxColumn119"
+        Me.DataGridViewTextBoxColumn119.HeaderText = "N°"
         Me.DataGridViewTextBoxColumn119.Name = "DataGridViewTextBoxColumn119"
         '
         'DataGridViewTextBoxColumn120
         '
-        Me.DataGridViewTextBoxColumn120.HeaderText = "DataGridViewTextBoxColumn120"
+        Me.DataGridViewTextBoxColumn120.HeaderText = "ID iPdA"
         Me.DataGridViewTextBoxColumn120.Name = "DataGridViewTextBoxColumn120"
         '
         'DataGridViewTextBoxColumn121
         '
-        Me.DataGridViewTextBoxColumn121.HeaderText = "DataGridViewTextBoxColumn121"
+        Me.DataGridViewTextBoxColumn121.HeaderText = "PdA"
         Me.DataGridViewTextBoxColumn121.Name = "DataGridViewTextBoxColumn121"
         '
         'DataGridViewTextBoxColumn122
         '
-        Me.DataGridViewTextBoxColumn122.HeaderText = "DataGridViewTextBoxColumn122"
+        Me.DataGridViewTextBoxColumn122.HeaderText = "Zip"
         Me.DataGridViewTextBoxColumn122.Name = "DataGridViewTextBoxColumn122"
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.AutoScroll = True
-        Me.Controls.Add(Me.CheckBox71)
-        Me.Controls.Add(Me.CheckBox70)
-        Me.Controls.Add(Me.Button106)
-        Me.Controls.Add(Me.Button105)
-        Me.Controls.Add(Me.Button104)
-        Me.Controls.Add(Me.Button103)
-        Me.Controls.Add(Me.Button102)
-        Me.Controls.Add(Me.Button101)
-        Me.Controls.Add(Me.Button100)
-        Me.Controls.Add(Me.CheckBox69)
-        Me.Controls.Add(Me.CheckBox68)
-        Me.Controls.Add(Me.CheckBox67)
-        Me.Controls.Add(Me.CheckBox66)
-        Me.Controls.Add(Me.CheckBox65)
-        Me.Controls.Add(Me.CheckBox72)
+        Me.TabPage29.Controls.Add(Me.CheckBox58)
+        Me.TabPage29.Controls.Add(Me.TextBox358)
+        Me.TabPage29.Controls.Add(Me.CheckBox59)
+        Me.TabPage29.Controls.Add(Me.TextBox359)
+        Me.TabPage29.Controls.Add(Me.CheckBox60)
+        Me.TabPage29.Controls.Add(Me.TextBox360)
+        Me.TabPage29.Controls.Add(Me.CheckBox63)
+        Me.TabPage29.Controls.Add(Me.TextBox363)
+        Me.TabPage29.Controls.Add(Me.CheckBox62)
+        Me.TabPage29.Controls.Add(Me.TextBox362)
+        Me.TabPage29.Controls.Add(Me.CheckBox61)
+        Me.TabPage29.Controls.Add(Me.DateTimePicker21)
+        Me.TabPage29.Controls.Add(Me.Label427)
+        Me.TabPage29.Controls.Add(Me.Button76)
+        Me.TabPage29.Controls.Add(Me.Button81)
+        Me.TabPage29.Controls.Add(Me.Button74)
+        Me.TabPage30.Controls.Add(Me.Button90)
+        Me.TabPage31.Controls.Add(Me.CheckBox65)
+        Me.TabPage31.Controls.Add(Me.CheckBox66)
+        Me.TabPage31.Controls.Add(Me.CheckBox67)
+        Me.TabPage31.Controls.Add(Me.CheckBox68)
+        Me.TabPage31.Controls.Add(Me.CheckBox69)
+        Me.TabPage31.Controls.Add(Me.Button100)
+        Me.TabPage31.Controls.Add(Me.Button101)
+        Me.TabPage31.Controls.Add(Me.Button102)
+        Me.TabPage31.Controls.Add(Me.TextBox371)
+        Me.TabPage31.Controls.Add(Me.TextBox373)
+        Me.TabPage31.Controls.Add(Me.CheckBox70)
+        Me.TabPage31.Controls.Add(Me.CheckBox71)
+        Me.TabPage31.Controls.Add(Me.CheckBox72)
+        Me.TabPage31.Controls.Add(Me.Button107)
+        Me.TabPage31.Controls.Add(Me.Button108)
+        Me.TabPage31.Controls.Add(Me.Button109)
+        Me.TabPage31.Controls.Add(Me.Button110)
+        Me.TabPage31.Controls.Add(Me.Button111)
+        Me.TabPage31.Controls.Add(Me.Button103)
+        Me.TabPage31.Controls.Add(Me.Button104)
+        Me.TabPage31.Controls.Add(Me.Button105)
+        Me.TabPage31.Controls.Add(Me.Button106)
         Me.Controls.Add(Me.TextBox372)
         Me.Controls.Add(Me.Label442)
         Me.Controls.Add(Me.Label443)
-        Me.Controls.Add(Me.TextBox371)
         Me.Controls.Add(Me.Label444)
         Me.Controls.Add(Me.Panel129)
-        Me.Controls.Add(Me.Button107)
-        Me.Controls.Add(Me.Button110)
-        Me.Controls.Add(Me.Button109)
-        Me.Controls.Add(Me.Button108)
-        Me.Controls.Add(Me.Button111)
-        Me.Controls.Add(Me.TextBox373)
         Me.Controls.Add(Me.Label445)
         Me.Controls.Add(Me.Panel130)
         Me.TabPage36.Controls.Add(Me.Panel65)
@@ -13446,7 +13559,6 @@ Partial Class FatturePA
         Me.TabPage36.Controls.Add(Me.ComboBox40)
         Me.TabPage36.Controls.Add(Me.Label272)
         Me.TabPage36.Controls.Add(Me.CheckBox33)
-        Me.TabControl6.Controls.Add(Me.TabPage36)
         Me.TabPage37.Controls.Add(Me.Panel71)
         Me.TabPage37.Controls.Add(Me.Panel72)
         Me.TabPage37.Controls.Add(Me.Button34)
@@ -13541,7 +13653,6 @@ Partial Class FatturePA
         Me.TabPage37.Controls.Add(Me.Label305)
         Me.TabPage37.Controls.Add(Me.TextBox261)
         Me.TabPage37.Controls.Add(Me.CheckBox40)
-        Me.TabControl6.Controls.Add(Me.TabPage37)
         Me.TabPage38.Controls.Add(Me.Panel85)
         Me.TabPage38.Controls.Add(Me.Panel86)
         Me.TabPage38.Controls.Add(Me.Button41)
@@ -13626,7 +13737,6 @@ Partial Class FatturePA
         Me.TabPage38.Controls.Add(Me.TextBox291)
         Me.TabPage38.Controls.Add(Me.TextBox292)
         Me.TabPage38.Controls.Add(Me.Label339)
-        Me.TabControl6.Controls.Add(Me.TabPage38)
         Me.TabPage39.Controls.Add(Me.Panel94)
         Me.TabPage39.Controls.Add(Me.Panel95)
         Me.TabPage39.Controls.Add(Me.ComboBox43)
@@ -13710,7 +13820,6 @@ Partial Class FatturePA
         Me.TabPage39.Controls.Add(Me.Label374)
         Me.TabPage39.Controls.Add(Me.TextBox315)
         Me.TabPage39.Controls.Add(Me.TextBox316)
-        Me.TabControl6.Controls.Add(Me.TabPage39)
         Me.TabPage40.Controls.Add(Me.Panel102)
         Me.TabPage40.Controls.Add(Me.Panel103)
         Me.TabPage40.Controls.Add(Me.TextBox317)
@@ -13762,7 +13871,6 @@ Partial Class FatturePA
         Me.TabPage40.Controls.Add(Me.TextBox335)
         Me.TabPage40.Controls.Add(Me.Label397)
         Me.TabPage40.Controls.Add(Me.Button48)
-        Me.TabControl6.Controls.Add(Me.TabPage40)
         Me.TabPage41.Controls.Add(Me.Panel106)
         Me.TabPage41.Controls.Add(Me.CheckBox48)
         Me.TabPage41.Controls.Add(Me.Panel107)
@@ -13778,13 +13886,11 @@ Partial Class FatturePA
         Me.TabPage41.Controls.Add(Me.TextBox338)
         Me.TabPage41.Controls.Add(Me.Label402)
         Me.TabPage41.Controls.Add(Me.Button50)
-        Me.TabControl6.Controls.Add(Me.TabPage41)
         Me.TabPage30.Controls.Add(Me.TextBox353)
         Me.TabPage30.Controls.Add(Me.CheckBox57)
         Me.TabPage30.Controls.Add(Me.CheckBox56)
         Me.TabPage30.Controls.Add(Me.CheckBox55)
         Me.TabPage30.Controls.Add(Me.Label421)
-        Me.TabPage30.Controls.Add(Me.Button76)
         Me.TabPage30.Controls.Add(Me.TextBox356)
         Me.TabPage30.Controls.Add(Me.TextBox355)
         Me.TabPage30.Controls.Add(Me.TextBox354)
@@ -13802,21 +13908,7 @@ Partial Class FatturePA
         Me.TabPage30.Controls.Add(Me.Panel122)
         Me.TabPage30.Controls.Add(Me.Label425)
         Me.TabPage30.Controls.Add(Me.Label426)
-        Me.TabPage30.Controls.Add(Me.Button81)
         Me.TabPage30.Controls.Add(Me.Button82)
-        Me.TabPage30.Controls.Add(Me.Label427)
-        Me.TabPage30.Controls.Add(Me.CheckBox58)
-        Me.TabPage30.Controls.Add(Me.CheckBox61)
-        Me.TabPage30.Controls.Add(Me.TextBox362)
-        Me.TabPage30.Controls.Add(Me.CheckBox62)
-        Me.TabPage30.Controls.Add(Me.TextBox363)
-        Me.TabPage30.Controls.Add(Me.CheckBox63)
-        Me.TabPage30.Controls.Add(Me.TextBox360)
-        Me.TabPage30.Controls.Add(Me.CheckBox60)
-        Me.TabPage30.Controls.Add(Me.TextBox359)
-        Me.TabPage30.Controls.Add(Me.CheckBox59)
-        Me.TabPage30.Controls.Add(Me.TextBox358)
-        Me.TabPage30.Controls.Add(Me.DateTimePicker21)
         Me.TabControl6.Controls.Add(Me.TabPage30)
         Me.TabPage31.Controls.Add(Me.Panel123)
         Me.TabPage31.Controls.Add(Me.Label431)
@@ -13844,7 +13936,6 @@ Partial Class FatturePA
         Me.TabPage31.Controls.Add(Me.Panel126)
         Me.TabPage31.Controls.Add(Me.PictureBox2)
         Me.TabPage31.Controls.Add(Me.Label438)
-        Me.TabPage31.Controls.Add(Me.Button90)
         Me.TabPage31.Controls.Add(Me.PictureBox4)
         Me.TabPage31.Controls.Add(Me.PictureBox3)
         Me.TabPage31.Controls.Add(Me.PictureBox5)
@@ -13870,7 +13961,6 @@ Partial Class FatturePA
         Me.TabPage31.Controls.Add(Me.Button98)
         Me.TabPage31.Controls.Add(Me.ToolStripContainer1)
         Me.TabControl6.Controls.Add(Me.TabPage31)
-        Me.TabPage42.Controls.Add(Me.Button74)
         Me.TabPage29.Controls.Add(Me.CheckBox64)
         Me.TabPage29.Controls.Add(Me.Panel124)
         Me.TabPage29.Controls.Add(Me.Button89)
@@ -13878,6 +13968,7 @@ Partial Class FatturePA
         Me.TabPage29.Controls.Add(Me.Label432)
         Me.Controls.Add(Me.TabControl6)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.Fixed3D
+        Me.ClientSize = New System.Drawing.Size(1709, 962)
         Me.Name = "FatturePA"
         Me.StartPosition = System.Windows.Forms.FormStartPosition.Manual
         Me.Text = "Fatturazione Elettronica"

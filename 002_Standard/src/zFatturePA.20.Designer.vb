@@ -159,62 +159,70 @@ Partial Class zFatturePA
         'Label196
         '
         Me.Label196.AutoSize = True
-        Me.Label196.Location = New System.Drawing.Point(8, 4)
+        Me.Label196.Location = New System.Drawing.Point(1445, 8)
         Me.Label196.Name = "Label196"
         Me.Label196.TabIndex = 0
-        Me.Label196.Text = "Label196"
+        Me.Label196.Text = "secondi"
         '
         'Label197
         '
         Me.Label197.AutoSize = True
-        Me.Label197.Location = New System.Drawing.Point(158, 4)
+        Me.Label197.Location = New System.Drawing.Point(8, 8)
         Me.Label197.Name = "Label197"
         Me.Label197.TabIndex = 1
-        Me.Label197.Text = "Label197"
+        Me.Label197.Text = "Anteprima (chiaro / XML)"
         '
         'TextBox2
         '
-        Me.TextBox2.Location = New System.Drawing.Point(308, 4)
+        Me.TextBox2.Location = New System.Drawing.Point(180, 4)
         Me.TextBox2.Name = "TextBox2"
-        Me.TextBox2.Size = New System.Drawing.Size(140, 20)
+        Me.TextBox2.ScrollBars = System.Windows.Forms.ScrollBars.Vertical
+        Me.TextBox2.ReadOnly = True
+        Me.TextBox2.Multiline = True
+        Me.TextBox2.Size = New System.Drawing.Size(390, 50)
         Me.TextBox2.TabIndex = 2
         '
         'TextBox172
         '
-        Me.TextBox172.Location = New System.Drawing.Point(458, 4)
+        Me.TextBox172.Location = New System.Drawing.Point(580, 4)
         Me.TextBox172.Name = "TextBox172"
-        Me.TextBox172.Size = New System.Drawing.Size(140, 20)
+        Me.TextBox172.ScrollBars = System.Windows.Forms.ScrollBars.Vertical
+        Me.TextBox172.ReadOnly = True
+        Me.TextBox172.Multiline = True
+        Me.TextBox172.Size = New System.Drawing.Size(390, 50)
         Me.TextBox172.TabIndex = 3
         '
         'NumericUpDown4
         '
-        Me.NumericUpDown4.Location = New System.Drawing.Point(608, 4)
+        Me.NumericUpDown4.Location = New System.Drawing.Point(1390, 6)
         Me.NumericUpDown4.Name = "NumericUpDown4"
-        Me.NumericUpDown4.Size = New System.Drawing.Size(140, 20)
+        Me.NumericUpDown4.Size = New System.Drawing.Size(50, 20)
         Me.NumericUpDown4.TabIndex = 4
         '
         'CheckBox24
         '
         Me.CheckBox24.AutoSize = True
-        Me.CheckBox24.Location = New System.Drawing.Point(758, 4)
+        Me.CheckBox24.Location = New System.Drawing.Point(1150, 8)
         Me.CheckBox24.Name = "CheckBox24"
+        Me.CheckBox24.Size = New System.Drawing.Size(235, 20)
         Me.CheckBox24.TabIndex = 5
-        Me.CheckBox24.Text = "CheckBox24"
+        Me.CheckBox24.Text = "Aggiorna automaticamente ogni"
         Me.CheckBox24.UseVisualStyleBackColor = True
         '
         'Button13
         '
-        Me.Button13.Location = New System.Drawing.Point(908, 4)
+        Me.Button13.Location = New System.Drawing.Point(980, 4)
         Me.Button13.Name = "Button13"
-        Me.Button13.Size = New System.Drawing.Size(140, 23)
+        Me.Button13.Size = New System.Drawing.Size(160, 26)
         Me.Button13.TabIndex = 6
-        Me.Button13.Text = "Button13"
+        Me.Button13.Text = "Aggiorna Anteprime"
         Me.Button13.UseVisualStyleBackColor = True
         '
         'Button33
         '
         Me.Button33.Location = New System.Drawing.Point(8, 4)
         Me.Button33.Name = "Button33"
+        Me.Button33.Visible = False
         Me.Button33.Size = New System.Drawing.Size(140, 23)
         Me.Button33.TabIndex = 0
         Me.Button33.Text = "Button33"
@@ -223,16 +231,17 @@ Partial Class zFatturePA
         'Label248
         '
         Me.Label248.AutoSize = True
-        Me.Label248.Location = New System.Drawing.Point(8, 4)
+        Me.Label248.Location = New System.Drawing.Point(8, 8)
         Me.Label248.Name = "Label248"
         Me.Label248.TabIndex = 0
-        Me.Label248.Text = "Label248"
+        Me.Label248.Text = "Documenti salvati (doppio clic per caricarne uno)"
         '
         'Label249
         '
         Me.Label249.AutoSize = True
         Me.Label249.Location = New System.Drawing.Point(158, 4)
         Me.Label249.Name = "Label249"
+        Me.Label249.Visible = False
         Me.Label249.TabIndex = 1
         Me.Label249.Text = "Label249"
         '
@@ -240,6 +249,7 @@ Partial Class zFatturePA
         '
         Me.TextBox72.Location = New System.Drawing.Point(308, 4)
         Me.TextBox72.Name = "TextBox72"
+        Me.TextBox72.Visible = False
         Me.TextBox72.Size = New System.Drawing.Size(140, 20)
         Me.TextBox72.TabIndex = 2
         '
@@ -247,6 +257,7 @@ Partial Class zFatturePA
         '
         Me.TextBox208.Location = New System.Drawing.Point(458, 4)
         Me.TextBox208.Name = "TextBox208"
+        Me.TextBox208.Visible = False
         Me.TextBox208.Size = New System.Drawing.Size(140, 20)
         Me.TextBox208.TabIndex = 3
         '
@@ -254,6 +265,7 @@ Partial Class zFatturePA
         '
         Me.Button30.Location = New System.Drawing.Point(608, 4)
         Me.Button30.Name = "Button30"
+        Me.Button30.Visible = False
         Me.Button30.Size = New System.Drawing.Size(140, 23)
         Me.Button30.TabIndex = 4
         Me.Button30.Text = "Button30"
@@ -278,6 +290,7 @@ Partial Class zFatturePA
         '
         Me.Panel64.Location = New System.Drawing.Point(8, 213)
         Me.Panel64.Name = "Panel64"
+        Me.Panel64.Visible = False
         Me.Panel64.Size = New System.Drawing.Size(1629, 43)
         Me.Panel64.TabIndex = 1
         '
@@ -294,7 +307,7 @@ Partial Class zFatturePA
         Me.TabPage49.Location = New System.Drawing.Point(4, 22)
         Me.TabPage49.Name = "TabPage49"
         Me.TabPage49.Size = New System.Drawing.Size(1589, 170)
-        Me.TabPage49.Text = "TabPage49"
+        Me.TabPage49.Text = "Dati Generali"
         Me.TabPage49.UseVisualStyleBackColor = True
         Me.TabPage49.Padding = New System.Windows.Forms.Padding(3)
         '
@@ -311,7 +324,7 @@ Partial Class zFatturePA
         Me.TabPage14.Location = New System.Drawing.Point(4, 22)
         Me.TabPage14.Name = "TabPage14"
         Me.TabPage14.Size = New System.Drawing.Size(1589, 170)
-        Me.TabPage14.Text = "TabPage14"
+        Me.TabPage14.Text = "Sconti/Maggiorazioni"
         Me.TabPage14.UseVisualStyleBackColor = True
         Me.TabPage14.Padding = New System.Windows.Forms.Padding(3)
         '
@@ -328,7 +341,7 @@ Partial Class zFatturePA
         Me.TabPage13.Location = New System.Drawing.Point(4, 22)
         Me.TabPage13.Name = "TabPage13"
         Me.TabPage13.Size = New System.Drawing.Size(1589, 170)
-        Me.TabPage13.Text = "TabPage13"
+        Me.TabPage13.Text = "Cassa Previdenziale"
         Me.TabPage13.UseVisualStyleBackColor = True
         Me.TabPage13.Padding = New System.Windows.Forms.Padding(3)
         '
@@ -344,7 +357,7 @@ Partial Class zFatturePA
         Me.TabPage43.Location = New System.Drawing.Point(4, 22)
         Me.TabPage43.Name = "TabPage43"
         Me.TabPage43.Size = New System.Drawing.Size(1621, 220)
-        Me.TabPage43.Text = "TabPage43"
+        Me.TabPage43.Text = "Dati Generali"
         Me.TabPage43.UseVisualStyleBackColor = True
         Me.TabPage43.Padding = New System.Windows.Forms.Padding(3)
         '
@@ -361,7 +374,7 @@ Partial Class zFatturePA
         Me.TabPage24.Location = New System.Drawing.Point(4, 22)
         Me.TabPage24.Name = "TabPage24"
         Me.TabPage24.Size = New System.Drawing.Size(1589, 170)
-        Me.TabPage24.Text = "TabPage24"
+        Me.TabPage24.Text = "Dettaglio Linee"
         Me.TabPage24.UseVisualStyleBackColor = True
         Me.TabPage24.Padding = New System.Windows.Forms.Padding(3)
         '
@@ -378,7 +391,7 @@ Partial Class zFatturePA
         Me.TabPage25.Location = New System.Drawing.Point(4, 22)
         Me.TabPage25.Name = "TabPage25"
         Me.TabPage25.Size = New System.Drawing.Size(1589, 170)
-        Me.TabPage25.Text = "TabPage25"
+        Me.TabPage25.Text = "Codici Articolo"
         Me.TabPage25.UseVisualStyleBackColor = True
         Me.TabPage25.Padding = New System.Windows.Forms.Padding(3)
         '
@@ -395,7 +408,7 @@ Partial Class zFatturePA
         Me.TabPage34.Location = New System.Drawing.Point(4, 22)
         Me.TabPage34.Name = "TabPage34"
         Me.TabPage34.Size = New System.Drawing.Size(1589, 170)
-        Me.TabPage34.Text = "TabPage34"
+        Me.TabPage34.Text = "Sconti/Maggiorazioni Linea"
         Me.TabPage34.UseVisualStyleBackColor = True
         Me.TabPage34.Padding = New System.Windows.Forms.Padding(3)
         '
@@ -411,7 +424,7 @@ Partial Class zFatturePA
         Me.TabPage46.Location = New System.Drawing.Point(4, 22)
         Me.TabPage46.Name = "TabPage46"
         Me.TabPage46.Size = New System.Drawing.Size(1621, 252)
-        Me.TabPage46.Text = "TabPage46"
+        Me.TabPage46.Text = "Beni/Servizi"
         Me.TabPage46.UseVisualStyleBackColor = True
         Me.TabPage46.Padding = New System.Windows.Forms.Padding(3)
         '
@@ -440,7 +453,7 @@ Partial Class zFatturePA
         '
         Me.Panel115.Location = New System.Drawing.Point(8, 1257)
         Me.Panel115.Name = "Panel115"
-        Me.Panel115.Size = New System.Drawing.Size(1653, 43)
+        Me.Panel115.Size = New System.Drawing.Size(1653, 60)
         Me.Panel115.TabIndex = 2
         '
         'TabPage28
@@ -461,317 +474,317 @@ Partial Class zFatturePA
         '
         'DataGridViewTextBoxColumn97
         '
-        Me.DataGridViewTextBoxColumn97.HeaderText = "DataGridViewTextBoxColumn97"
+        Me.DataGridViewTextBoxColumn97.HeaderText = "ID"
         Me.DataGridViewTextBoxColumn97.Name = "DataGridViewTextBoxColumn97"
         '
         'Column60
         '
-        Me.Column60.HeaderText = "Column60"
+        Me.Column60.HeaderText = "Numero"
         Me.Column60.Name = "Column60"
         '
         'DataGridViewTextBoxColumn98
         '
-        Me.DataGridViewTextBoxColumn98.HeaderText = "DataGridViewTextBoxColumn98"
+        Me.DataGridViewTextBoxColumn98.HeaderText = "Anno"
         Me.DataGridViewTextBoxColumn98.Name = "DataGridViewTextBoxColumn98"
         '
         'DataGridViewTextBoxColumn1
         '
-        Me.DataGridViewTextBoxColumn1.HeaderText = "DataGridViewTextBoxColumn1"
+        Me.DataGridViewTextBoxColumn1.HeaderText = "ID"
         Me.DataGridViewTextBoxColumn1.Name = "DataGridViewTextBoxColumn1"
         '
         'Column2
         '
-        Me.Column2.HeaderText = "Column2"
+        Me.Column2.HeaderText = "Fattura"
         Me.Column2.Name = "Column2"
         '
         'DataGridViewTextBoxColumn2
         '
-        Me.DataGridViewTextBoxColumn2.HeaderText = "DataGridViewTextBoxColumn2"
+        Me.DataGridViewTextBoxColumn2.HeaderText = "Tipo Doc."
         Me.DataGridViewTextBoxColumn2.Name = "DataGridViewTextBoxColumn2"
         '
         'Column1
         '
-        Me.Column1.HeaderText = "Column1"
+        Me.Column1.HeaderText = "Divisa"
         Me.Column1.Name = "Column1"
         '
         'DataGridViewTextBoxColumn4
         '
-        Me.DataGridViewTextBoxColumn4.HeaderText = "DataGridViewTextBoxColumn4"
+        Me.DataGridViewTextBoxColumn4.HeaderText = "Data"
         Me.DataGridViewTextBoxColumn4.Name = "DataGridViewTextBoxColumn4"
         '
         'DataGridViewTextBoxColumn3
         '
-        Me.DataGridViewTextBoxColumn3.HeaderText = "DataGridViewTextBoxColumn3"
+        Me.DataGridViewTextBoxColumn3.HeaderText = "Numero"
         Me.DataGridViewTextBoxColumn3.Name = "DataGridViewTextBoxColumn3"
         '
         'Column92
         '
-        Me.Column92.HeaderText = "Column92"
+        Me.Column92.HeaderText = "Numerazione"
         Me.Column92.Name = "Column92"
         '
         'Column15
         '
-        Me.Column15.HeaderText = "Column15"
+        Me.Column15.HeaderText = "Tipo Ritenuta"
         Me.Column15.Name = "Column15"
         '
         'Column16
         '
-        Me.Column16.HeaderText = "Column16"
+        Me.Column16.HeaderText = "Importo Ritenuta"
         Me.Column16.Name = "Column16"
         '
         'Column17
         '
-        Me.Column17.HeaderText = "Column17"
+        Me.Column17.HeaderText = "Aliquota Ritenuta"
         Me.Column17.Name = "Column17"
         '
         'Column18
         '
-        Me.Column18.HeaderText = "Column18"
+        Me.Column18.HeaderText = "Causale Pagamento"
         Me.Column18.Name = "Column18"
         '
         'Column14
         '
-        Me.Column14.HeaderText = "Column14"
+        Me.Column14.HeaderText = "Importo Bollo"
         Me.Column14.Name = "Column14"
         '
         'Column3
         '
-        Me.Column3.HeaderText = "Column3"
+        Me.Column3.HeaderText = "Importo Tot. Doc."
         Me.Column3.Name = "Column3"
         '
         'Column4
         '
-        Me.Column4.HeaderText = "Column4"
+        Me.Column4.HeaderText = "Arrotondamento"
         Me.Column4.Name = "Column4"
         '
         'Column5
         '
-        Me.Column5.HeaderText = "Column5"
+        Me.Column5.HeaderText = "Causale"
         Me.Column5.Name = "Column5"
         '
         'Column6
         '
-        Me.Column6.HeaderText = "Column6"
+        Me.Column6.HeaderText = "Art. 73"
         Me.Column6.Name = "Column6"
         '
         'DataGridViewTextBoxColumn16
         '
-        Me.DataGridViewTextBoxColumn16.HeaderText = "DataGridViewTextBoxColumn16"
+        Me.DataGridViewTextBoxColumn16.HeaderText = "N°"
         Me.DataGridViewTextBoxColumn16.Name = "DataGridViewTextBoxColumn16"
         '
         'DataGridViewTextBoxColumn18
         '
-        Me.DataGridViewTextBoxColumn18.HeaderText = "DataGridViewTextBoxColumn18"
+        Me.DataGridViewTextBoxColumn18.HeaderText = "Fattura"
         Me.DataGridViewTextBoxColumn18.Name = "DataGridViewTextBoxColumn18"
         '
         'DataGridViewTextBoxColumn19
         '
-        Me.DataGridViewTextBoxColumn19.HeaderText = "DataGridViewTextBoxColumn19"
+        Me.DataGridViewTextBoxColumn19.HeaderText = "Tipo"
         Me.DataGridViewTextBoxColumn19.Name = "DataGridViewTextBoxColumn19"
         '
         'DataGridViewTextBoxColumn21
         '
-        Me.DataGridViewTextBoxColumn21.HeaderText = "DataGridViewTextBoxColumn21"
+        Me.DataGridViewTextBoxColumn21.HeaderText = "Percentuale"
         Me.DataGridViewTextBoxColumn21.Name = "DataGridViewTextBoxColumn21"
         '
         'DataGridViewTextBoxColumn20
         '
-        Me.DataGridViewTextBoxColumn20.HeaderText = "DataGridViewTextBoxColumn20"
+        Me.DataGridViewTextBoxColumn20.HeaderText = "Importo"
         Me.DataGridViewTextBoxColumn20.Name = "DataGridViewTextBoxColumn20"
         '
         'DataGridViewTextBoxColumn14
         '
-        Me.DataGridViewTextBoxColumn14.HeaderText = "DataGridViewTextBoxColumn14"
+        Me.DataGridViewTextBoxColumn14.HeaderText = "N°"
         Me.DataGridViewTextBoxColumn14.Name = "DataGridViewTextBoxColumn14"
         '
         'Column7
         '
-        Me.Column7.HeaderText = "Column7"
+        Me.Column7.HeaderText = "Fattura"
         Me.Column7.Name = "Column7"
         '
         'DataGridViewTextBoxColumn15
         '
-        Me.DataGridViewTextBoxColumn15.HeaderText = "DataGridViewTextBoxColumn15"
+        Me.DataGridViewTextBoxColumn15.HeaderText = "Tipo Cassa"
         Me.DataGridViewTextBoxColumn15.Name = "DataGridViewTextBoxColumn15"
         '
         'DataGridViewTextBoxColumn17
         '
-        Me.DataGridViewTextBoxColumn17.HeaderText = "DataGridViewTextBoxColumn17"
+        Me.DataGridViewTextBoxColumn17.HeaderText = "Importo Contributo"
         Me.DataGridViewTextBoxColumn17.Name = "DataGridViewTextBoxColumn17"
         '
         'Column8
         '
-        Me.Column8.HeaderText = "Column8"
+        Me.Column8.HeaderText = "Aliquota Cassa"
         Me.Column8.Name = "Column8"
         '
         'Column13
         '
-        Me.Column13.HeaderText = "Column13"
+        Me.Column13.HeaderText = "Imponibile Cassa"
         Me.Column13.Name = "Column13"
         '
         'Column19
         '
-        Me.Column19.HeaderText = "Column19"
+        Me.Column19.HeaderText = "Aliquota IVA"
         Me.Column19.Name = "Column19"
         '
         'Column20
         '
-        Me.Column20.HeaderText = "Column20"
+        Me.Column20.HeaderText = "Ritenuta"
         Me.Column20.Name = "Column20"
         '
         'Column21
         '
-        Me.Column21.HeaderText = "Column21"
+        Me.Column21.HeaderText = "Natura"
         Me.Column21.Name = "Column21"
         '
         'Column22
         '
-        Me.Column22.HeaderText = "Column22"
+        Me.Column22.HeaderText = "Rif. Amministrazione"
         Me.Column22.Name = "Column22"
         '
         'DataGridViewTextBoxColumn5
         '
-        Me.DataGridViewTextBoxColumn5.HeaderText = "DataGridViewTextBoxColumn5"
+        Me.DataGridViewTextBoxColumn5.HeaderText = "ID"
         Me.DataGridViewTextBoxColumn5.Name = "DataGridViewTextBoxColumn5"
         '
         'DataGridViewTextBoxColumn6
         '
-        Me.DataGridViewTextBoxColumn6.HeaderText = "DataGridViewTextBoxColumn6"
+        Me.DataGridViewTextBoxColumn6.HeaderText = "Fattura"
         Me.DataGridViewTextBoxColumn6.Name = "DataGridViewTextBoxColumn6"
         '
         'DataGridViewTextBoxColumn7
         '
-        Me.DataGridViewTextBoxColumn7.HeaderText = "DataGridViewTextBoxColumn7"
+        Me.DataGridViewTextBoxColumn7.HeaderText = "ID Riga"
         Me.DataGridViewTextBoxColumn7.Name = "DataGridViewTextBoxColumn7"
         '
         'DataGridViewTextBoxColumn8
         '
-        Me.DataGridViewTextBoxColumn8.HeaderText = "DataGridViewTextBoxColumn8"
+        Me.DataGridViewTextBoxColumn8.HeaderText = "N° Linea"
         Me.DataGridViewTextBoxColumn8.Name = "DataGridViewTextBoxColumn8"
         '
         'DataGridViewTextBoxColumn9
         '
-        Me.DataGridViewTextBoxColumn9.HeaderText = "DataGridViewTextBoxColumn9"
+        Me.DataGridViewTextBoxColumn9.HeaderText = "Tipo"
         Me.DataGridViewTextBoxColumn9.Name = "DataGridViewTextBoxColumn9"
         '
         'Column9
         '
-        Me.Column9.HeaderText = "Column9"
+        Me.Column9.HeaderText = "Descrizione"
         Me.Column9.Name = "Column9"
         '
         'Column10
         '
-        Me.Column10.HeaderText = "Column10"
+        Me.Column10.HeaderText = "Quantità"
         Me.Column10.Name = "Column10"
         '
         'Column11
         '
-        Me.Column11.HeaderText = "Column11"
+        Me.Column11.HeaderText = "U.M."
         Me.Column11.Name = "Column11"
         '
         'Column12
         '
-        Me.Column12.HeaderText = "Column12"
+        Me.Column12.HeaderText = "Inizio Periodo"
         Me.Column12.Name = "Column12"
         '
         'Column53
         '
-        Me.Column53.HeaderText = "Column53"
+        Me.Column53.HeaderText = "Fine Periodo"
         Me.Column53.Name = "Column53"
         '
         'Column67
         '
-        Me.Column67.HeaderText = "Column67"
+        Me.Column67.HeaderText = "Prezzo Unitario"
         Me.Column67.Name = "Column67"
         '
         'Column68
         '
-        Me.Column68.HeaderText = "Column68"
+        Me.Column68.HeaderText = "Prezzo Totale"
         Me.Column68.Name = "Column68"
         '
         'Column54
         '
-        Me.Column54.HeaderText = "Column54"
+        Me.Column54.HeaderText = "Aliquota IVA"
         Me.Column54.Name = "Column54"
         '
         'Column55
         '
-        Me.Column55.HeaderText = "Column55"
+        Me.Column55.HeaderText = "Ritenuta"
         Me.Column55.Name = "Column55"
         '
         'Column56
         '
-        Me.Column56.HeaderText = "Column56"
+        Me.Column56.HeaderText = "Natura"
         Me.Column56.Name = "Column56"
         '
         'DataGridViewTextBoxColumn10
         '
-        Me.DataGridViewTextBoxColumn10.HeaderText = "DataGridViewTextBoxColumn10"
+        Me.DataGridViewTextBoxColumn10.HeaderText = "Rif. Amministrazione"
         Me.DataGridViewTextBoxColumn10.Name = "DataGridViewTextBoxColumn10"
         '
         'Column69
         '
-        Me.Column69.HeaderText = "Column69"
+        Me.Column69.HeaderText = "Riep. Aliquota"
         Me.Column69.Name = "Column69"
         '
         'Column70
         '
-        Me.Column70.HeaderText = "Column70"
+        Me.Column70.HeaderText = "Riep. Natura"
         Me.Column70.Name = "Column70"
         '
         'Column61
         '
-        Me.Column61.HeaderText = "Column61"
+        Me.Column61.HeaderText = "Spese Accessorie"
         Me.Column61.Name = "Column61"
         '
         'Column62
         '
-        Me.Column62.HeaderText = "Column62"
+        Me.Column62.HeaderText = "Arrotondamento"
         Me.Column62.Name = "Column62"
         '
         'Column65
         '
-        Me.Column65.HeaderText = "Column65"
+        Me.Column65.HeaderText = "Imponibile"
         Me.Column65.Name = "Column65"
         '
         'Column66
         '
-        Me.Column66.HeaderText = "Column66"
+        Me.Column66.HeaderText = "Imposta"
         Me.Column66.Name = "Column66"
         '
         'Column63
         '
-        Me.Column63.HeaderText = "Column63"
+        Me.Column63.HeaderText = "Esigibilità IVA"
         Me.Column63.Name = "Column63"
         '
         'Column64
         '
-        Me.Column64.HeaderText = "Column64"
+        Me.Column64.HeaderText = "Rif. Normativo"
         Me.Column64.Name = "Column64"
         '
         'DataGridViewTextBoxColumn11
         '
-        Me.DataGridViewTextBoxColumn11.HeaderText = "DataGridViewTextBoxColumn11"
+        Me.DataGridViewTextBoxColumn11.HeaderText = "N°"
         Me.DataGridViewTextBoxColumn11.Name = "DataGridViewTextBoxColumn11"
         '
         'DataGridViewTextBoxColumn73
         '
-        Me.DataGridViewTextBoxColumn73.HeaderText = "DataGridViewTextBoxColumn73"
+        Me.DataGridViewTextBoxColumn73.HeaderText = "Fattura"
         Me.DataGridViewTextBoxColumn73.Name = "DataGridViewTextBoxColumn73"
         '
         'DataGridViewTextBoxColumn74
         '
-        Me.DataGridViewTextBoxColumn74.HeaderText = "DataGridViewTextBoxColumn74"
+        Me.DataGridViewTextBoxColumn74.HeaderText = "Linea"
         Me.DataGridViewTextBoxColumn74.Name = "DataGridViewTextBoxColumn74"
         '
         'DataGridViewTextBoxColumn75
         '
-        Me.DataGridViewTextBoxColumn75.HeaderText = "DataGridViewTextBoxColumn75"
+        Me.DataGridViewTextBoxColumn75.HeaderText = "Tipo Codice"
         Me.DataGridViewTextBoxColumn75.Name = "DataGridViewTextBoxColumn75"
         '
         'DataGridViewTextBoxColumn77
         '
-        Me.DataGridViewTextBoxColumn77.HeaderText = "DataGridViewTextBoxColumn77"
+        Me.DataGridViewTextBoxColumn77.HeaderText = "Valore Codice"
         Me.DataGridViewTextBoxColumn77.Name = "DataGridViewTextBoxColumn77"
         Me.Panel115.Controls.Add(Me.NumericUpDown4)
         Me.Panel115.Controls.Add(Me.Label196)
