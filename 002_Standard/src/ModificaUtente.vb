@@ -400,7 +400,7 @@ ERRORI:
         End If
     End Sub
 
-    Private Sub TextBox10_TextChanged(sender As Object, e As EventArgs)
+    Private Sub TextBox10_TextChanged(sender As Object, e As EventArgs) Handles TextBox10.TextChanged
         If ComboBox2.Text = "Seleziona l'utente" = False And TextBox9.Text = "" = False Then
             Button2.Enabled = True
         Else

@@ -1,21 +1,6 @@
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class zElencoUtenti
-    Inherits System.Windows.Forms.Form
-
-    'Form esegue l'override del metodo Dispose per pulire l'elenco dei componenti.
-    <System.Diagnostics.DebuggerNonUserCode()> _
-    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
-        Try
-            If disposing AndAlso components IsNot Nothing Then
-                components.Dispose()
-            End If
-        Finally
-            MyBase.Dispose(disposing)
-        End Try
-    End Sub
-
-    'Richiesto da Progettazione Windows Form
-    Private components As System.ComponentModel.IContainer
+    Inherits ElencoUtenti
 
     'NOTA: la procedura che segue è richiesta da Progettazione Windows Form
     'Può essere modificata in Progettazione Windows Form.  
@@ -26,12 +11,10 @@ Partial Class zElencoUtenti
         '
         'zElencoUtenti
         '
-        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
-        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.ClientSize = New System.Drawing.Size(300, 120)
         Me.Name = "zElencoUtenti"
-        Me.Text = "Elenco Utenti"
+        Me.Text = "iNet - Elenco Utenti"
         Me.ResumeLayout(False)
+        Me.PerformLayout()
 
     End Sub
 End Class

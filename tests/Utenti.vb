@@ -1,0 +1,313 @@
+Imports System.IO
+Imports MySql.Data.MySqlClient
+Imports NUnit.Framework
+
+' The users', options', database, help and main window's jobs (Account Utente, Opzioni, Info), as
+' a user works them from Principale's menu, logged in, on the Access files and, for the z twins, on
+' MariaDB after the switch made through ServerRemoto's own code.
+<TestFixture>
+Public Class Utenti
+
+    Private Const Server As String = "Data Source=127.0.0.1;Database=contabilita;User=ottica;Password=ottica;"
+
+    ' Luca, an employee, password luca22 as the user forms store it (each character moved on by 4).
+    Private Const Luca As String = "INSERT INTO Utente (Nome,Cognome,Password,Ruolo,Indirizzo,Telefono,Cellulare,Attivo) VALUES ('Luca','Neri','pyge66','Dipendente','-','-','-','SI')"
+    ' Mario, the administrator (password prova1), as Accedi makes him on the Access file.
+    Private Const Amministratore As String = "INSERT INTO Utente (Nome,Cognome,Password,Ruolo,Indirizzo,Telefono,Cellulare,Attivo) VALUES ('Mario','-','tvsze5','Amministratore','-','-','-','SI')"
+
+    ' Account Utente > Nuovo Utente: the administrator adds an employee; the user and the audit row are written.
+    <Test>
+    Public Sub NuovoUtenteRegistraUtenteERuolo()
+        NuovoUtenteRegistraUtenteERuolo(False)
+    End Sub
+
+    <Test>
+    Public Sub NuovoUtenteRegistraUtenteERuoloSuMySql()
+        NuovoUtenteRegistraUtenteERuolo(True)
+    End Sub
+
+    Private Sub NuovoUtenteRegistraUtenteERuolo(ByVal remota As Boolean)
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Accedi(messaggi)
+        Try
+            If remota Then Remoto(principale, messaggi, Amministratore)
+            Premi(principale, "ToolStripMenuItem49")
+            NuovoUtente(Modulo(Nome(remota, "InsUtente")), "Luca", "luca22", "Dipendente")
+            Assert.IsEmpty(messaggi)
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual("Luca|pyge66|Dipendente|SI", Leggi(remota, "SELECT Nome,Password,Ruolo,Attivo FROM Utente WHERE Nome='Luca'"))
+        Assert.AreEqual("Aggiunto l'Utente: Luca con il ruolo di Dipendente|Mario", Leggi(remota, "SELECT Testo,Utente FROM Operazioni WHERE Testo LIKE '%Luca%'"))
+    End Sub
+
+    ' Account Utente > Disconnetti Utente closes the menus; Connetti Utente lets Luca in with his
+    ' password, with an employee's menus. Both are logged (the log-out on the Access file always).
+    <Test>
+    Public Sub DisconnettiEConnettiUtente()
+        DisconnettiEConnettiUtente(False)
+    End Sub
+
+    <Test>
+    Public Sub DisconnettiEConnettiUtenteSuMySql()
+        DisconnettiEConnettiUtente(True)
+    End Sub
+
+    Private Sub DisconnettiEConnettiUtente(ByVal remota As Boolean)
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Accedi(messaggi)
+        Try
+            If remota Then Remoto(principale, messaggi, Amministratore)
+            Esegui(remota, Luca)
+            Premi(principale, "ToolStripMenuItem48")
+            Assert.AreEqual({"Si desidera disconnettere l'UTENTE attualmente in uso?"}, messaggi.ToArray())
+            Assert.IsFalse(Voce(principale, "ClientiToolStripMenuItem").Enabled)
+            Assert.AreEqual("", Casella(principale, "TextBox1").Text)
+            messaggi.Clear()
+            Premi(principale, "ToolStripMenuItem47")
+            Dim accesso As Form = Modulo(Nome(remota, "SelUtente"))
+            Attendi(Function() accesso.Visible)
+            Casella(accesso, "UsernameTextBox").Text = "Luca"
+            Casella(accesso, "PasswordTextBox").Text = "luca22"
+            CType(Casella(accesso, "OK"), Button).PerformClick()
+            Attendi(Function() Not accesso.Visible)
+            Assert.AreEqual({"Benvenuto Luca"}, messaggi.ToArray())
+            Assert.AreEqual("Dipendente|Luca", Casella(principale, "TextBox1").Text & "|" & Casella(principale, "TextBox6").Text)
+            Assert.IsTrue(Voce(principale, "ClientiToolStripMenuItem").Enabled)
+            Assert.IsFalse(Voce(principale, "ToolStripMenuItem49").Enabled, "Nuovo Utente")
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual("L'Utente con username: Mario si è disconnesso|Mario", Sqlite("Database.mdb", "SELECT Testo,Utente FROM Operazioni WHERE Testo LIKE '%disconnesso'"))
+        Assert.AreEqual("L'Utente con username: Luca ha effettuato l'accesso|Luca", Leggi(remota, "SELECT Testo,Utente FROM Operazioni WHERE Testo LIKE '%accesso'"))
+    End Sub
+
+    ' Account Utente > Modifica Dati Utente: Luca picked and his password given (Accedi), his surname,
+    ' role and password changed and saved. The audit row names the user of Utente2 (the administrator).
+    <Test>
+    Public Sub ModificaDatiUtente()
+        ModificaDatiUtente(False)
+    End Sub
+
+    <Test>
+    Public Sub ModificaDatiUtenteSuMySql()
+        ModificaDatiUtente(True)
+    End Sub
+
+    Private Sub ModificaDatiUtente(ByVal remota As Boolean)
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Accedi(messaggi)
+        Try
+            If remota Then Remoto(principale, messaggi, Amministratore & ";INSERT INTO Utente2 (ID,Nome) VALUES (1,'Mario')")
+            Esegui(remota, Luca)
+            Premi(principale, "ToolStripMenuItem50")
+            Dim modifica As Form = Modulo(Nome(remota, "ModificaUtente"))
+            Attendi(Function() modifica.Visible)
+            Dim utenti As ComboBox = Casella(modifica, "ComboBox2")
+            utenti.SelectedIndex = utenti.Items.IndexOf("Luca")
+            Casella(modifica, "TextBox9").Text = "luca22"
+            CType(Casella(modifica, "Button2"), Button).PerformClick()
+            Assert.AreEqual("Neri|luca22|Dipendente", Casella(modifica, "TextBox2").Text & "|" & Casella(modifica, "TextBox3").Text & "|" & Casella(modifica, "ComboBox1").Text)
+            Casella(modifica, "TextBox2").Text = "Bruni"
+            Casella(modifica, "TextBox3").Text = "luca3333"
+            Casella(modifica, "TextBox4").Text = "luca3333"
+            Dim ruoli As ComboBox = Casella(modifica, "ComboBox1")
+            ruoli.SelectedIndex = ruoli.Items.IndexOf("Collaboratore")
+            CType(Casella(modifica, "Button1"), Button).PerformClick()
+            Assert.AreEqual("Dati Modificati", Casella(modifica, "TextBox8").Text)
+            Assert.IsEmpty(messaggi)
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual("Luca|Bruni|pyge7777|Collaboratore|SI", Leggi(remota, "SELECT Nome,Cognome,Password,Ruolo,Attivo FROM Utente WHERE Nome='Luca'"))
+        Assert.AreEqual("Modificato l'Utente: Luca in Luca con il ruolo di Collaboratore|Mario", Leggi(remota, "SELECT Testo,Utente FROM Operazioni WHERE Testo LIKE 'Modificato l%'"))
+    End Sub
+
+    ' Account Utente > Elenco Utenti lists every user, active or not, without the password.
+    <Test>
+    Public Sub ElencoUtentiMostraGliUtenti()
+        ElencoUtentiMostraGliUtenti(False)
+    End Sub
+
+    <Test>
+    Public Sub ElencoUtentiMostraGliUtentiSuMySql()
+        ElencoUtentiMostraGliUtenti(True)
+    End Sub
+
+    Private Sub ElencoUtentiMostraGliUtenti(ByVal remota As Boolean)
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Accedi(messaggi)
+        Try
+            If remota Then Remoto(principale, messaggi, Amministratore)
+            Esegui(remota, Luca.Replace("'SI'", "'NO'"))
+            Premi(principale, "ElencoUtentiToolStripMenuItem")
+            Assert.AreEqual("Mario - Amministratore SI|Luca Neri Dipendente NO", Righe(Modulo(Nome(remota, "ElencoUtenti")), 0, 1, 2, 6))
+            Assert.IsEmpty(messaggi)
+        Finally
+            Esci(principale)
+        End Try
+    End Sub
+
+    ' Account Utente > Disattiva Utente lists the active users but the administrator; Luca, picked,
+    ' is disabled and leaves the list.
+    <Test>
+    Public Sub DisattivaUtente()
+        DisattivaUtente(False)
+    End Sub
+
+    <Test>
+    Public Sub DisattivaUtenteSuMySql()
+        DisattivaUtente(True)
+    End Sub
+
+    Private Sub DisattivaUtente(ByVal remota As Boolean)
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Accedi(messaggi)
+        Try
+            If remota Then Remoto(principale, messaggi, Amministratore)
+            Esegui(remota, Luca)
+            Premi(principale, "ToolStripMenuItem51")
+            AttivaDaLista(Modulo(Nome(remota, "DisattivaUtente")), "Luca Neri    Ruolo : Dipendente ")
+            Assert.IsEmpty(messaggi)
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual("NO", Leggi(remota, "SELECT Attivo FROM Utente WHERE Nome='Luca'"))
+        Assert.AreEqual("L'Utente con username: Luca è stato disattivato|Mario", Leggi(remota, "SELECT Testo,Utente FROM Operazioni WHERE Testo LIKE '%disattivato'"))
+    End Sub
+
+    ' Account Utente > Riattiva Utente lists the disabled users; Luca, picked, is active again.
+    <Test>
+    Public Sub RiattivaUtente()
+        RiattivaUtente(False)
+    End Sub
+
+    <Test>
+    Public Sub RiattivaUtenteSuMySql()
+        RiattivaUtente(True)
+    End Sub
+
+    Private Sub RiattivaUtente(ByVal remota As Boolean)
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Accedi(messaggi)
+        Try
+            If remota Then Remoto(principale, messaggi, Amministratore)
+            Esegui(remota, Luca.Replace("'SI'", "'NO'"))
+            Premi(principale, "ToolStripMenuItem52")
+            AttivaDaLista(Modulo(Nome(remota, "RiattivaUtente")), "Luca Neri    Ruolo : Dipendente ")
+            Assert.IsEmpty(messaggi)
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual("SI", Leggi(remota, "SELECT Attivo FROM Utente WHERE Nome='Luca'"))
+        Assert.AreEqual("L'Utente con username: Luca è stato riattivato|Mario", Leggi(remota, "SELECT Testo,Utente FROM Operazioni WHERE Testo LIKE '%riattivato'"))
+    End Sub
+
+    ' Account Utente > Archivio Operazioni lists the log, the latest first. (The log is dated from the
+    ' install on: controlli() takes an older row for a damaged database.)
+    <Test>
+    Public Sub ArchivioOperazioniElencaIlRegistro()
+        ArchivioOperazioniElencaIlRegistro(False)
+    End Sub
+
+    <Test>
+    Public Sub ArchivioOperazioniElencaIlRegistroSuMySql()
+        ArchivioOperazioniElencaIlRegistro(True)
+    End Sub
+
+    Private Sub ArchivioOperazioniElencaIlRegistro(ByVal remota As Boolean)
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Accedi(messaggi)
+        Try
+            If remota Then Remoto(principale, messaggi, Amministratore)
+            Esegui(remota, "INSERT INTO Operazioni (Data,Ora,Testo,Utente) VALUES ('" & Date.Today.ToString("yyyy-MM-dd") & " 00:00:00','9:30','Inserito il Cliente:  Rossi Maria','Luca')")
+            Premi(principale, "ToolStripMenuItem53")
+            Dim archivio As Form = Modulo(Nome(remota, "ArchivioOperazioni"))
+            StringAssert.StartsWith(Date.Today & " 9:30 Inserito il Cliente:  Rossi Maria Luca|", Righe(archivio, 0, 1, 2, 3))
+            Assert.Greater(CType(Casella(archivio, "DataGridView1"), DataGridView).RowCount, 1)
+            Assert.IsEmpty(messaggi)
+        Finally
+            Esci(principale)
+        End Try
+    End Sub
+
+    ' Account Utente > Visual Pro Operazioni: the log searched by user, period and words.
+    <Test>
+    Public Sub VisualProOperazioniCercaPerUtentePeriodoETesto()
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Accedi(messaggi)
+        Try
+            Sqlite("Database.mdb", "INSERT INTO Operazioni (Data,Ora,Testo,Utente) VALUES (date('now','localtime') || ' 00:00:00','9:30','Inserito il Cliente:  Rossi Maria','Luca'),(date('now','localtime','+1 day') || ' 00:00:00','10:00','Inserito il Cliente:  Bianchi Anna','Luca')," &
+                   "(date('now','localtime','+1 day') || ' 00:00:00','11:00','Inserito il Cliente:  Verdi Ugo','Mario'),(date('now','localtime','+1 day') || ' 00:00:00','11:30','Eliminato il cliente  (Verdi Ugo)','Luca'),(date('now','localtime','+3 day') || ' 00:00:00','8:00','Inserito il Cliente:  Neri Ada','Luca')")
+            Premi(principale, "VisualOperazioniToolStripMenuItem")
+            Dim ricerca As Form = Modulo("VisualProOperazioni")
+            Attendi(Function() ricerca.Visible)
+            Dim utenti As ComboBox = Casella(ricerca, "ComboBox1")
+            utenti.SelectedIndex = utenti.Items.IndexOf("Luca")
+            CType(Casella(ricerca, "DateTimePicker1"), DateTimePicker).Value = Date.Today
+            CType(Casella(ricerca, "DateTimePicker2"), DateTimePicker).Value = Date.Today.AddDays(2)
+            Casella(ricerca, "TextBox1").Text = "Inserito"
+            CType(Casella(ricerca, "Button1"), Button).PerformClick()
+            Assert.AreEqual("Inserito il Cliente:  Bianchi Anna|Inserito il Cliente:  Rossi Maria", Righe(ricerca, 2))
+            Assert.IsEmpty(messaggi)
+        Finally
+            Esci(principale)
+        End Try
+    End Sub
+
+    ' The switch to MariaDB (PassaAMySql), the remote database's own rows put in, the messages of the switch dropped.
+    Private Shared Sub Remoto(ByVal principale As Form, ByVal messaggi As List(Of String), ByVal sql As String)
+        PassaAMySql(principale)
+        Magazzino.MySqlEsegui(sql)
+        messaggi.Clear()
+    End Sub
+
+    ' The form's name on the storage of the test: its z twin on MariaDB.
+    Private Shared Function Nome(ByVal remota As Boolean, ByVal form As String) As String
+        Return If(remota, "z" & form, form)
+    End Function
+
+    ' SQL run on the storage of the test: MariaDB when remota, else Database.mdb.
+    Private Shared Sub Esegui(ByVal remota As Boolean, ByVal sql As String)
+        If remota Then Magazzino.MySqlEsegui(sql) Else Sqlite("Database.mdb", sql)
+    End Sub
+
+    ' The rows of a query on the storage of the test: values joined by |, rows by newline.
+    Private Shared Function Leggi(ByVal remota As Boolean, ByVal sql As String) As String
+        If Not remota Then Return Sqlite("Database.mdb", sql)
+        Dim righe As New List(Of String)
+        Using cn As New MySqlConnection(Server)
+            cn.Open()
+            Using dr As MySqlDataReader = New MySqlCommand(sql, cn).ExecuteReader()
+                While dr.Read()
+                    righe.Add(String.Join("|", Enumerable.Range(0, dr.FieldCount).Select(Function(i) dr(i).ToString())))
+                End While
+            End Using
+        End Using
+        Return String.Join(vbLf, righe)
+    End Function
+
+    ' A menu item of the main form, by its name.
+    Private Shared Function Voce(ByVal form As Form, ByVal nome As String) As ToolStripMenuItem
+        Return Casella(form, nome)
+    End Function
+
+    ' The rows of the form's DataGridView1, each the cells of the columns given joined by spaces (by
+    ' "|" when one column), the rows joined by "|".
+    Private Shared Function Righe(ByVal form As Form, ByVal ParamArray colonne As Integer()) As String
+        Attendi(Function() form.Visible)
+        Dim griglia As DataGridView = Casella(form, "DataGridView1")
+        Return String.Join("|", griglia.Rows.Cast(Of DataGridViewRow).Select(Function(r) String.Join(If(colonne.Length = 1, "|", " "), colonne.Select(Function(c) r.Cells(c).FormattedValue))))
+    End Function
+
+    ' The user of the list (Disattiva/Riattiva Utente) picked and its button pressed.
+    Private Shared Sub AttivaDaLista(ByVal form As Form, ByVal voce As String)
+        Attendi(Function() form.Visible)
+        Dim lista As ListBox = Casella(form, "ListBox1")
+        lista.SelectedIndex = lista.Items.IndexOf(voce)
+        Assert.AreNotEqual(-1, lista.SelectedIndex, voce)
+        CType(Casella(form, "Button1"), Button).PerformClick()
+        Assert.AreEqual(-1, lista.Items.IndexOf(voce))
+    End Sub
+
+End Class
