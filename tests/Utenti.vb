@@ -255,6 +255,116 @@ Public Class Utenti
         End Try
     End Sub
 
+    ' Opzioni > Opzioni Documenti > Misure: two units saved, the second renamed.
+    <Test>
+    Public Sub MisureSalvaEModifica()
+        MisureSalvaEModifica(False)
+    End Sub
+
+    <Test>
+    Public Sub MisureSalvaEModificaSuMySql()
+        MisureSalvaEModifica(True)
+    End Sub
+
+    Private Sub MisureSalvaEModifica(ByVal remota As Boolean)
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Accedi(messaggi)
+        Try
+            If remota Then Remoto(principale, messaggi, "DELETE FROM Misura")
+            Premi(principale, "ToolStripMenuItem31")
+            Dim misure As Form = Modulo(Nome(remota, "GestMisura"))
+            Attendi(Function() misure.Visible)
+            Salva(misure, "PZ", "KG")
+            Scegli(misure, 1)
+            Casella(misure, "TextBox2").Text = "LT"
+            CType(Casella(misure, "Button2"), Button).PerformClick()
+            Assert.AreEqual({"Unità di misura salvata.", "Unità di misura salvata.", "L'unità di misura è stata modificata."}, messaggi.ToArray())
+            Assert.AreEqual("N° 2", Casella(misure, "Label1").Text)
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual("PZ" & vbLf & "LT", Leggi(remota, "SELECT Nome FROM Misura ORDER BY ID"))
+    End Sub
+
+    ' Opzioni > Opzioni Documenti > Tipo Pagamento: two payment types saved, the first deleted.
+    <Test>
+    Public Sub TipoPagamentoSalvaEdElimina()
+        TipoPagamentoSalvaEdElimina(False)
+    End Sub
+
+    <Test>
+    Public Sub TipoPagamentoSalvaEdEliminaSuMySql()
+        TipoPagamentoSalvaEdElimina(True)
+    End Sub
+
+    Private Sub TipoPagamentoSalvaEdElimina(ByVal remota As Boolean)
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Accedi(messaggi)
+        Try
+            If remota Then Remoto(principale, messaggi, "DELETE FROM Pagamento")
+            Premi(principale, "ToolStripMenuItem32")
+            Dim pagamenti As Form = Modulo(Nome(remota, "GestPagamento"))
+            Attendi(Function() pagamenti.Visible)
+            Salva(pagamenti, "Contanti", "Bonifico")
+            Scegli(pagamenti, 0)
+            CType(Casella(pagamenti, "Button1"), Button).PerformClick()
+            Assert.AreEqual({"Pagamento salvato.", "Pagamento salvato.", "Eliminare il pagamento Contanti ?"}, messaggi.ToArray())
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual("Bonifico", Leggi(remota, "SELECT Nome FROM Pagamento ORDER BY ID"))
+    End Sub
+
+    ' Opzioni > Opzioni Documenti > Art Iva: two exemption articles saved with their text, the text of
+    ' the second changed.
+    <Test>
+    Public Sub ArtIvaSalvaEModifica()
+        ArtIvaSalvaEModifica(False)
+    End Sub
+
+    <Test>
+    Public Sub ArtIvaSalvaEModificaSuMySql()
+        ArtIvaSalvaEModifica(True)
+    End Sub
+
+    Private Sub ArtIvaSalvaEModifica(ByVal remota As Boolean)
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Accedi(messaggi)
+        Try
+            If remota Then Remoto(principale, messaggi, "DELETE FROM ARTIVA")
+            Premi(principale, "ToolStripMenuItem34")
+            Dim articoli As Form = Modulo(Nome(remota, "GestArtIva"))
+            Attendi(Function() articoli.Visible)
+            Casella(articoli, "TextBox3").Text = "Esente art. 10"
+            Salva(articoli, "Art. 10")
+            Casella(articoli, "TextBox3").Text = "Fuori campo art. 15"
+            Salva(articoli, "Art. 15")
+            Scegli(articoli, 1)
+            Assert.AreEqual("Fuori campo art. 15", Casella(articoli, "TextBox4").Text)
+            Casella(articoli, "TextBox3").Text = "Escluso art. 15"
+            CType(Casella(articoli, "Button2"), Button).PerformClick()
+            Assert.AreEqual({"Art. salvato.", "Art. salvato.", "L'Art. è stato modificato."}, messaggi.ToArray())
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual("Art. 10|Esente art. 10" & vbLf & "Art. 15|Escluso art. 15", Leggi(remota, "SELECT ARTIVA,Contenuto FROM ARTIVA ORDER BY ID"))
+    End Sub
+
+    ' Each name typed in the form's new-name box (TextBox2) and saved (Button3).
+    Private Shared Sub Salva(ByVal form As Form, ByVal ParamArray nomi As String())
+        For Each voce As String In nomi
+            Casella(form, "TextBox2").Text = voce
+            CType(Casella(form, "Button3"), Button).PerformClick()
+        Next
+    End Sub
+
+    ' A row of the form's DataGridView1 clicked.
+    Private Shared Sub Scegli(ByVal form As Form, ByVal riga As Integer)
+        Dim griglia As DataGridView = Casella(form, "DataGridView1")
+        griglia.CurrentCell = griglia(0, riga)
+        GetType(DataGridView).GetMethod("OnCellClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(griglia, New Object() {New DataGridViewCellEventArgs(0, riga)})
+    End Sub
+
     ' The switch to MariaDB (PassaAMySql), the remote database's own rows put in, the messages of the switch dropped.
     Private Shared Sub Remoto(ByVal principale As Form, ByVal messaggi As List(Of String), ByVal sql As String)
         PassaAMySql(principale)
