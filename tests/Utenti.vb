@@ -350,11 +350,43 @@ Public Class Utenti
         Assert.AreEqual("Art. 10|Esente art. 10" & vbLf & "Art. 15|Escluso art. 15", Leggi(remota, "SELECT ARTIVA,Contenuto FROM ARTIVA ORDER BY ID"))
     End Sub
 
+    ' Opzioni > Opzioni Documenti > Opzioni Tipologie: the types the start makes are listed; a new
+    ' type is added with the names of its data, another changed, a third deleted.
+    <Test>
+    Public Sub OpzioniTipologieAggiungeModificaEdElimina()
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Accedi(messaggi)
+        Try
+            Premi(principale, "OpzioniTipologieToolStripMenuItem")
+            Dim tipologie As Form = Modulo("GestTipologiaMerce")
+            Assert.AreEqual("VISTA|SOLE|LENTE|LAC|SOLUZIONE", Righe(tipologie, 1))
+            Scrivi(tipologie, "TextBox1", "ASTUCCIO", "TextBox2", "Materiale", "TextBox3", "-", "TextBox4", "-", "TextBox5", "Colore")
+            CType(Casella(tipologie, "Button1"), Button).PerformClick()
+            Scegli(tipologie, 3)
+            Assert.AreEqual("LAC|Materiale|R.Base", Casella(tipologie, "TextBox1").Text & "|" & Casella(tipologie, "TextBox2").Text & "|" & Casella(tipologie, "TextBox3").Text)
+            Scrivi(tipologie, "TextBox3", "Raggio Base")
+            CType(Casella(tipologie, "Button2"), Button).PerformClick()
+            Scegli(tipologie, 4)
+            CType(Casella(tipologie, "Button3"), Button).PerformClick()
+            Assert.AreEqual({"Tipologia salvata.", "La tipologia è stata modificata.", "Eliminare la tipologia SOLUZIONE ?"}, messaggi.ToArray())
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual("VISTA|SOLE|LENTE|LAC Raggio Base|ASTUCCIO Materiale - - Colore", Sqlite("Database.mdb", "SELECT group_concat(Tipologia || CASE Tipologia WHEN 'LAC' THEN ' ' || Dato02 WHEN 'ASTUCCIO' THEN ' ' || Dato01 || ' ' || Dato02 || ' ' || Dato03 || ' ' || Dato04 ELSE '' END, '|') FROM TipologieMerce"))
+    End Sub
+
     ' Each name typed in the form's new-name box (TextBox2) and saved (Button3).
     Private Shared Sub Salva(ByVal form As Form, ByVal ParamArray nomi As String())
         For Each voce As String In nomi
             Casella(form, "TextBox2").Text = voce
             CType(Casella(form, "Button3"), Button).PerformClick()
+        Next
+    End Sub
+
+    ' Text typed in the form's boxes: name, text, name, text...
+    Private Shared Sub Scrivi(ByVal form As Form, ByVal ParamArray valori As String())
+        For i As Integer = 0 To valori.Length - 1 Step 2
+            Casella(form, valori(i)).Text = valori(i + 1)
         Next
     End Sub
 
