@@ -375,6 +375,124 @@ Public Class Utenti
         Assert.AreEqual("VISTA|SOLE|LENTE|LAC Raggio Base|ASTUCCIO Materiale - - Colore", Sqlite("Database.mdb", "SELECT group_concat(Tipologia || CASE Tipologia WHEN 'LAC' THEN ' ' || Dato02 WHEN 'ASTUCCIO' THEN ' ' || Dato01 || ' ' || Dato02 || ' ' || Dato03 || ' ' || Dato04 ELSE '' END, '|') FROM TipologieMerce"))
     End Sub
 
+    ' Opzioni > Strumenti di Sistema: the sale prices of all goods raised by 10%, after two
+    ' confirmations, and the use logged.
+    <Test>
+    Public Sub StrumentiDiSistemaAumentaIPrezziDiVendita()
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Accedi(messaggi)
+        Try
+            Sqlite("Database.mdb", "INSERT INTO Merce (CODBAR,Campo1,Campo2,Campo7) VALUES ('8001234567897','Astuccio',40,100);INSERT INTO Materiale (Merce,Nome,PrezzoA,PrezzoV) VALUES (1,'Astuccio',40,100)")
+            Premi(principale, "StrumentiToolStripMenuItem")
+            Dim strumenti As Form = Modulo("StrumentiMerce")
+            Attendi(Function() strumenti.Visible)
+            CType(Casella(strumenti, "RadioButton13"), RadioButton).Checked = True
+            CType(Casella(strumenti, "CheckBox25"), CheckBox).Checked = True
+            CType(Casella(strumenti, "NumericUpDown1"), NumericUpDown).Value = 10
+            CType(Casella(strumenti, "Button1"), Button).PerformClick()
+            Assert.AreEqual(3, messaggi.Count, String.Join(" / ", messaggi))
+            Assert.AreEqual("Modifiche Cifre Terminate." & vbCrLf & "1 prezzi corretti del 10%", messaggi(2))
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual("40.0|110.0|40.0|110.0", Sqlite("Database.mdb", "SELECT Campo2,Campo7,PrezzoA,PrezzoV FROM Merce JOIN Materiale ON Materiale.Merce=Merce.ID"))
+        Assert.AreEqual("Utilizzato lo Strumento di Sistema 'Correzione Prezzi Merce' incremento del 10% - Tipologia  Vendita |Mario", Sqlite("Database.mdb", "SELECT Testo,Utente FROM Operazioni WHERE Testo LIKE 'Utilizzato%'"))
+    End Sub
+
+    ' Opzioni > Server / Client (LAN): this station, a server, is to become a client of the server's
+    ' database picked in the file dialog; the last confirmation is answered No, as the switch ends
+    ' by restarting the program (here, the test runner), so nothing is written. The item is
+    ' enabled only with an unlock code, which stays in force: the test begins behind it, with the
+    ' item's handler.
+    <Test>
+    Public Sub ServerClientChiedeIlDatabaseDelServer()
+        Dim server As String = Path.Combine(Application.StartupPath, "Server", "Database.mdb")
+        Directory.CreateDirectory(Path.GetDirectoryName(server))
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Accedi(messaggi)
+        Try
+            Assert.IsFalse(Voce(principale, "ServerClientToolStripMenuItem").Enabled)
+            File.Copy(Path.Combine(Application.StartupPath, "Database.mdb"), server, True)
+            CType(Casella(principale, "OpenFileDialog1"), OpenFileDialog).FileName = server
+            ConDialoghi(Sub() Chiama(principale, "ServerClientToolStripMenuItem_Click"), DialogResult.No)
+            Assert.AreEqual({"Questa postazione è attualmente impostata come SERVER." & vbCr & "Si desidera modificarla in modalità CLIENT?",
+                             "ATTENZIONE !!!" & vbCr & "Si sta per impostare il percorso di rete del cliente." & vbCr & "PROCEDERE?", "Operazione annullata!"}, messaggi.ToArray())
+            Assert.AreEqual(Path.Combine(Application.StartupPath, "Database.mdb"), Path.GetFullPath(Casella(principale, "TextBox5").Text.Replace("\", "/")))
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual("0", Sqlite("Database.mdb", "SELECT count(*) FROM Table19 WHERE CODICE='NET'"))
+    End Sub
+
+    ' Opzioni > Assistenza Remota: the maker's remote-support program is not in the program's
+    ' folder, so the user is told where to download it.
+    <Test>
+    Public Sub AssistenzaRemotaSenzaIlSupportoDiceDoveScaricarlo()
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Accedi(messaggi)
+        Try
+            Premi(principale, "AssistenzaRemotaToolStripMenuItem")
+            StringAssert.StartsWith("Il supporto per l'assistenza remota non è stato installato.", messaggi.Single())
+        Finally
+            Esci(principale)
+        End Try
+    End Sub
+
+    ' Opzioni > Sfondo > Personalizzato: a picture picked in the file dialog is copied beside the
+    ' program and becomes the main window's background; Predefinito goes back to the default one.
+    ' Both are kept in Table19 and logged.
+    <Test>
+    Public Sub SfondoPersonalizzatoEPredefinito()
+        Dim immagine As String = Path.Combine(Application.StartupPath, "Immagini", "Mare.png")
+        Directory.CreateDirectory(Path.GetDirectoryName(immagine))
+        Using mare As New Drawing.Bitmap(40, 30)
+            mare.SetPixel(1, 1, Drawing.Color.Blue)
+            mare.Save(immagine, Drawing.Imaging.ImageFormat.Png)
+        End Using
+        File.Delete(Path.Combine(Application.StartupPath, "Sfondo.png"))
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Accedi(messaggi)
+        Try
+            ConDialoghi(Sub() Premi(principale, "PersonalizzaToolStripMenuItem"), file:=immagine)
+            Assert.IsEmpty(messaggi)
+            Assert.AreEqual("SfondoPersonalizzato|png", Sqlite("Database.mdb", "SELECT CampoA1,CampoA2 FROM Table19 WHERE CODICE='Sfondo'"))
+            Assert.AreEqual(File.ReadAllBytes(immagine), File.ReadAllBytes(Path.Combine(Application.StartupPath, "Sfondo.png")))
+            Assert.AreEqual(Drawing.Color.Blue.ToArgb(), CType(principale.BackgroundImage, Drawing.Bitmap).GetPixel(1, 1).ToArgb())
+            Premi(principale, "PredefinitoToolStripMenuItem")
+            Assert.AreSame(CType(Casella(Modulo("ArcImg"), "PictureBox8"), PictureBox).Image, principale.BackgroundImage)
+            Assert.IsEmpty(messaggi)
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual("SfondoBase|", Sqlite("Database.mdb", "SELECT CampoA1,CampoA2 FROM Table19 WHERE CODICE='Sfondo'"))
+        Assert.AreEqual(2, CInt(Sqlite("Database.mdb", "SELECT count(*) FROM Operazioni WHERE Testo LIKE 'Selezionato %Sfodno%'")))
+    End Sub
+
+    ' azione run while a timer confirms (OK) the file and folder dialogs it opens, on what the test
+    ' set in them or on the file given, typed in; the questions that follow a dialog are answered dopo.
+    Private Shared Sub ConDialoghi(ByVal azione As Action, Optional ByVal dopo As DialogResult = DialogResult.Yes, Optional ByVal file As String = Nothing)
+        Dim timer As New Timer With {.Interval = 100}
+        AddHandler timer.Tick, Sub()
+                                   For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                                       If Not f.Visible OrElse Not f.GetType().Name.EndsWith("DialogForm") Then Continue For
+                                       Dim apri As Button = f.Controls.OfType(Of Button).FirstOrDefault(Function(b) b.Text = "Open")
+                                       If file Is Nothing OrElse apri Is Nothing Then
+                                           f.DialogResult = DialogResult.OK
+                                       Else
+                                           f.Controls.OfType(Of ComboBox).First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = file
+                                           apri.PerformClick()
+                                       End If
+                                       RispondiMessaggi(New List(Of String), dopo).Stop()
+                                   Next
+                               End Sub
+        timer.Start()
+        Try
+            azione()
+        Finally
+            timer.Stop()
+        End Try
+    End Sub
+
     ' Each name typed in the form's new-name box (TextBox2) and saved (Button3).
     Private Shared Sub Salva(ByVal form As Form, ByVal ParamArray nomi As String())
         For Each voce As String In nomi

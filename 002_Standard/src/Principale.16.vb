@@ -489,7 +489,7 @@ Partial Public Class Principale
                 ' If the custom file has been removed, the built-in image is used so the form
                 ' still gets a background.
                 If File.Exists(Application.StartupPath & "\Sfondo." & ext) Then
-                    ArcImg.PictureBox9.Load(Application.StartupPath & "\Sfondo." & ext)
+                    ArcImg.PictureBox9.Load(Path.Combine(Application.StartupPath, "Sfondo." & ext))
                     Me.BackgroundImage = ArcImg.PictureBox9.Image
                 Else
                     Me.BackgroundImage = ArcImg.PictureBox8.Image

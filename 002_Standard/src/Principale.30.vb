@@ -656,7 +656,7 @@ Partial Public Class Principale
                         End If
 
                         MsgBox("Postazione impostata come CLIENT." & vbCr & "Il software sarà riavviato per rendere effettive le modifiche.", MsgBoxStyle.Information)
-                        Process.Start(Application.StartupPath & "\CyraTro.exe", "open")
+                        Process.Start(Application.ExecutablePath, "open")
                         Me.Close()
                         '--------------------------------------------------------------------------
                     Else
@@ -700,7 +700,7 @@ Partial Public Class Principale
 
                 TextBox5.Text = Application.StartupPath & "\Database.mdb"
                 MsgBox("Postazione impostata come SERVER." & vbCr & "Il software sarà riavviato per rendere effettive le modifiche.", MsgBoxStyle.Information)
-                Process.Start(Application.StartupPath & "\CyraTro.exe", "open")
+                Process.Start(Application.ExecutablePath, "open")
                 Me.Close()
                 '--------------------------------------------------------------------------
             Else

@@ -514,7 +514,7 @@ Partial Public Class Principale
 
                 ' Loads from the copied file, not the chosen one, so the background does not
                 ' depend on the source file staying in place.
-                ArcImg.PictureBox9.Load(Application.StartupPath & "\Sfondo." & Estensione)
+                ArcImg.PictureBox9.Load(Path.Combine(Application.StartupPath, "Sfondo." & Estensione))
                 Me.BackgroundImage = ArcImg.PictureBox9.Image
                 If objConnection.State = ConnectionState.Open Then
                     objConnection.Close()
@@ -555,7 +555,7 @@ Partial Public Class Principale
                     da4 = CType(cmd4.ExecuteScalar(), MySqlDataAdapter)
                 End If
 
-                ArcImg.PictureBox9.Load(Application.StartupPath & "\Sfondo." & Estensione)
+                ArcImg.PictureBox9.Load(Path.Combine(Application.StartupPath, "Sfondo." & Estensione))
                 Me.BackgroundImage = ArcImg.PictureBox9.Image
                 If ConnectionMysql.State = ConnectionState.Open Then
                     ConnectionMysql.Close()
