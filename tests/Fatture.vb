@@ -201,7 +201,7 @@ Public Class Fatture
     End Sub
 
     ' Cancella Fattura: invoice 1 of March 2025 picked, its client and rows shown, printed, then ELIMINA,
-    ' answered Yes: the invoice, its rows and its Table01 row are gone.
+    ' answered Yes: the invoice is gone from every table its emit writes.
     <Test>
     Public Sub DelFatturaEliminaLaFattura()
         CancellaFattura(False)
@@ -219,7 +219,7 @@ Public Class Fatture
         Dim timer As Timer = ChiudiAnteprime(anteprime)
         Try
             If remoto Then PassaAMySql(principale)
-            Scrivi(remoto, DatiSocietari & DueClienti & Tabelle & UnaFattura)
+            Scrivi(remoto, DatiSocietari & DueClienti & Tabelle & UnaFattura & "INSERT INTO Table03 (Codice,CampoA1,Note1) VALUES ('1','','');")
             messaggi.Clear()
             Premi(principale, "ToolStripMenuItem4")
             Dim form As Form = Modulo(If(remoto, "zDelFattura", "DelFattura"))
@@ -239,7 +239,7 @@ Public Class Fatture
             Esci(principale)
         End Try
         Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
-        For Each tabella As String In {"Fatture", "ContenutoFattura", "Table01"}
+        For Each tabella As String In {"Fatture", "ContenutoFattura", "ClienteFattura", "IntestazioneFattura", "IvaFatture", "Table01", "Table03"}
             Assert.AreEqual("0", Leggi(remoto, "SELECT count(*) FROM " & tabella), tabella)
         Next
     End Sub
@@ -384,7 +384,7 @@ Public Class Fatture
     End Sub
 
     ' Cancella Fattura Ricevuta: received invoice 1 of March 2025 picked, its supplier and rows shown, then
-    ' ELIMINA, answered Yes: the invoice and its rows are gone.
+    ' ELIMINA, answered Yes: the invoice is gone from every table its registration writes.
     <Test>
     Public Sub DelFatturaREliminaLaFattura()
         CancellaFatturaRicevuta(False)
@@ -417,7 +417,7 @@ Public Class Fatture
             Esci(principale)
         End Try
         Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
-        For Each tabella As String In {"FattureR", "ContenutoFatturaR"}
+        For Each tabella As String In {"FattureR", "ContenutoFatturaR", "ClienteFatturaR", "IntestazioneFatturaR", "IvaFattureR"}
             Assert.AreEqual("0", Leggi(remoto, "SELECT count(*) FROM " & tabella), tabella)
         Next
     End Sub
@@ -554,7 +554,7 @@ Public Class Fatture
     End Sub
 
     ' Cancella Ricevuta Fiscale: receipt 1 of March 2025 picked, its client and rows shown, then ELIMINA,
-    ' answered Yes: the receipt and its rows are gone.
+    ' answered Yes: the receipt is gone from every table its emit writes.
     <Test>
     Public Sub DelRicevutaFiscaleEliminaLaRicevuta()
         CancellaRicevuta(False)
@@ -570,7 +570,7 @@ Public Class Fatture
         Dim principale As Standard.Principale = Accedi(messaggi)
         Try
             If remoto Then PassaAMySql(principale)
-            Scrivi(remoto, DatiSocietari & DueClienti & Tabelle & UnaRicevuta)
+            Scrivi(remoto, DatiSocietari & DueClienti & Tabelle & UnaRicevuta & "INSERT INTO Table03RF (Codice,CampoA1,Note1) VALUES ('1','','');")
             messaggi.Clear()
             Premi(principale, "ToolStripMenuItem20")
             Dim form As Form = Modulo(If(remoto, "zDelRicevutaFiscale", "DelRicevutaFiscale"))
@@ -587,7 +587,7 @@ Public Class Fatture
             Esci(principale)
         End Try
         Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
-        For Each tabella As String In {"RicevuteFiscali", "ContenutoRicevutaFiscale"}
+        For Each tabella As String In {"RicevuteFiscali", "ContenutoRicevutaFiscale", "ClienteRicevutaFiscale", "IntestazioneRicevutaFiscale", "IvaRicFisc", "Table01", "Table03RF"}
             Assert.AreEqual("0", Leggi(remoto, "SELECT count(*) FROM " & tabella), tabella)
         Next
     End Sub

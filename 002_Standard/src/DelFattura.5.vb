@@ -403,6 +403,10 @@ ErrorHandler:  ' Error-handling routine.
             sSQL = "DELETE FROM Fatture WHERE ID=" & idfattura & ""
             objCommando2 = New OleDbCommand(sSQL, objConnection)
             dataAdaptero2 = objCommando2.ExecuteScalar
+            ' The document's client, header and VAT rates go with it.
+            For Each tabella As String In {"ClienteFattura WHERE Fattura", "IntestazioneFattura WHERE Fattura", "IvaFatture WHERE IDFattura", "Table03 WHERE Codice"}
+                Principale.EseguiFatture(objConnection, "DELETE FROM " & tabella & "=@p0", idfattura)
+            Next
 
             ' CampoA1 is compared as text, so the ID is written between quotes.
             sSQL = "SELECT count(CampoA2) FROM Table01 WHERE CampoA1='" & idfattura & "'"

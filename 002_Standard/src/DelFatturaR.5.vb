@@ -337,6 +337,10 @@ Err_Renamed:
             quer = "DELETE FROM FattureR WHERE ID=" & idfattura & ""
             Dim comando3 As New OleDbCommand(quer, objConnection)
             adapter2 = comando3.ExecuteScalar()
+            ' The document's client, header and VAT rates go with it.
+            For Each tabella As String In {"ClienteFatturaR WHERE Fattura", "IntestazioneFatturaR WHERE Fattura", "IvaFattureR WHERE IDFattura"}
+                Principale.EseguiFatture(objConnection, "DELETE FROM " & tabella & "=@p0", idfattura)
+            Next
 
             ' The deletion is logged only after both deletes have run. The user name comes from
             ' TextBox6 on Principale.

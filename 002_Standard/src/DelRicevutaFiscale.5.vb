@@ -299,6 +299,10 @@ errore:
             Dim Query7 As New OleDb.OleDbCommand(STRINGA1, objConnection)
             Dim RisultatoScalare7 As OleDbDataAdapter
             RisultatoScalare7 = Query7.ExecuteScalar
+            ' The document's client, header and VAT rates go with it.
+            For Each tabella As String In {"ClienteRicevutaFiscale WHERE Fattura", "IntestazioneRicevutaFiscale WHERE Fattura", "IvaRicFisc WHERE IDFattura", "Table03RF WHERE Codice"}
+                Principale.EseguiFatture(objConnection, "DELETE FROM " & tabella & "=@p0", rservizio)
+            Next
             '*****cervca e cancella eventuali dati in cashflow**************************************************
             Dim RICERCACASHFLOW As String
             ' CampoA7 is compared as text, so the receipt ID is quoted. The cash-flow rows are

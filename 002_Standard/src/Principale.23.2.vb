@@ -407,7 +407,7 @@ Partial Public Class Principale
     End Function
 
     ' A statement with its values as @p0, @p1, ... in order; the first column of its first row.
-    Private Function EseguiFatture(ByVal cn As System.Data.Common.DbConnection, ByVal sql As String, ByVal ParamArray valori() As Object) As Object
+    Friend Function EseguiFatture(ByVal cn As System.Data.Common.DbConnection, ByVal sql As String, ByVal ParamArray valori() As Object) As Object
         Dim cmd As System.Data.Common.DbCommand = cn.CreateCommand()
         cmd.CommandText = sql
         For i As Integer = 0 To valori.Length - 1

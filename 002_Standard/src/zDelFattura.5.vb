@@ -342,6 +342,10 @@ errHandler:
             Dim sqlAdapter As MySqlDataAdapter
 
             sqlAdapter = sqlCommand.ExecuteScalar()
+            ' The document's client, header and VAT rates go with it.
+            For Each tabella As String In {"ClienteFattura WHERE Fattura", "IntestazioneFattura WHERE Fattura", "IvaFatture WHERE IDFattura", "Table03 WHERE Codice"}
+                Principale.EseguiFatture(objConnection, "DELETE FROM " & tabella & "=@p0", idFattura)
+            Next
 
             sSQL = "SELECT count(CampoA2) FROM Table01 WHERE CampoA1='" & idFattura & "'"
             osqlCommand = New MySqlCommand(sSQL, objConnection)

@@ -246,6 +246,10 @@ Err_Comando:
             strISCR3 = "DELETE FROM FattureR WHERE ID=" & ID & ""
             cmd23 = New MySqlCommand(strISCR3, objConnection)
             dtr23 = cmd23.ExecuteScalar
+            ' The document's client, header and VAT rates go with it.
+            For Each tabella As String In {"ClienteFatturaR WHERE Fattura", "IntestazioneFatturaR WHERE Fattura", "IvaFattureR WHERE IDFattura"}
+                Principale.EseguiFatture(objConnection, "DELETE FROM " & tabella & "=@p0", ID)
+            Next
             'ELIMINAZIONE NEL DATABASE
             If objConnection.State = Data.ConnectionState.Open Then objConnection.Close()
             ' fine cancellazione

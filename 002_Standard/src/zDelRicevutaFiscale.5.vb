@@ -242,6 +242,10 @@ ErrorHandler:
             Testo2 = "DELETE FROM RicevuteFiscali WHERE ID=" & IDricevuta & ""
             Comando = New MySql.Data.MySqlClient.MySqlCommand(Testo2, objConnection)
             Dim RisultatoScalare2 As MySql.Data.MySqlClient.MySqlDataAdapter = Comando.ExecuteScalar
+            ' The document's client, header and VAT rates go with it.
+            For Each tabella As String In {"ClienteRicevutaFiscale WHERE Fattura", "IntestazioneRicevutaFiscale WHERE Fattura", "IvaRicFisc WHERE IDFattura", "Table03RF WHERE Codice"}
+                Principale.EseguiFatture(objConnection, "DELETE FROM " & tabella & "=@p0", IDricevuta)
+            Next
             ' CampoA7 is compared against the ID as a quoted string. The count is checked first,
             ' so the DELETE runs only when linked rows exist.
             Testo2 = "SELECT count(CampoA8) FROM Table01 WHERE CampoA7='" & IDricevuta & "'"
