@@ -152,7 +152,8 @@ Public Class Fatture
     End Sub
 
     ' Modifica Fattura: invoice 1 of March 2025 picked by year, month and number, a row added and the
-    ' first row modified, the payment changed, the preview looked at, then MODIFICA.
+    ' first row modified, the payment changed, the client taken Da Anagrafica, the preview looked at,
+    ' then MODIFICA.
     <Test>
     Public Sub ModFatturaModificaRigheEPagamento()
         ModificaFattura(False)
@@ -187,9 +188,10 @@ Public Class Fatture
             Casella(form, "TextBox10").Text = "3"
             Clic(form, "Button2") ' Modifica riga
             Scegli(form, "ComboBox4", "Bonifico")
+            CType(Casella(form, "CheckBox2"), CheckBox).Checked = True ' Da Anagrafica
             Clic(form, "Button7") ' ANTEPRIMA
             Clic(form, "Button6") ' MODIFICA
-            Assert.AreEqual({"La fattura sarà emessa con i dati visualizzati del destinatario.", "Fattura modificata"}, messaggi.ToArray())
+            Assert.AreEqual({"Fattura modificata"}, messaggi.ToArray())
             Assert.AreEqual(1, anteprime.Count)
         Finally
             timer.Stop()
@@ -198,6 +200,7 @@ Public Class Fatture
         Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
         Assert.AreEqual("1|10|3|2025|Bonifico", Leggi(remoto, "SELECT Numero,Giorno,Mese,Anno,Pagamento FROM Fatture"))
         Assert.AreEqual("Montatura|3|100" & vbLf & "Astuccio|1|10", Leggi(remoto, "SELECT Descrizione,Quantità,PrezzoUni FROM ContenutoFattura ORDER BY ID"))
+        Assert.AreEqual("Verdi|Anna|VRDNNA", Leggi(remoto, "SELECT Cognome,Nome,CF FROM ClienteFattura"))
     End Sub
 
     ' Cancella Fattura: invoice 1 of March 2025 picked, its client and rows shown, printed, then ELIMINA,
@@ -339,7 +342,7 @@ Public Class Fatture
     End Sub
 
     ' Modifica Fattura Ricevuta: received invoice 1 of March 2025 picked, a row added, the payment changed,
-    ' the preview looked at, then MODIFICA.
+    ' the other supplier picked and taken Da Anagrafica, the preview looked at, then MODIFICA.
     <Test>
     Public Sub ModFatturaRModificaRigheEPagamento()
         ModificaFatturaRicevuta(False)
@@ -370,6 +373,8 @@ Public Class Fatture
             Assert.AreEqual("Lenti Srl", Casella(form, "TextBox20").Text)
             Riga(form, "1", "Astuccio", "10", "22", "0")
             Scegli(form, "ComboBox4", "Bonifico")
+            Scegli(form, "ComboBox8", "Montature Spa")
+            CType(Casella(form, "CheckBox2"), CheckBox).Checked = True ' Da Anagrafica
             Clic(form, "Button7") ' ANTEPRIMA
             Clic(form, "Button6") ' MODIFICA
             Assert.Contains("Fattura modificata", messaggi)
@@ -381,6 +386,7 @@ Public Class Fatture
         Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
         Assert.AreEqual("1|10|3|2025|Bonifico", Leggi(remoto, "SELECT Numero,Giorno,Mese,Anno,Pagamento FROM FattureR"))
         Assert.AreEqual("Lenti|5|40" & vbLf & "Astuccio|1|10", Leggi(remoto, "SELECT Descrizione,Quantità,PrezzoUni FROM ContenutoFatturaR ORDER BY ID"))
+        Assert.AreEqual("Montature Spa|02222222222", Leggi(remoto, "SELECT RagSociale,Piva FROM ClienteFatturaR"))
     End Sub
 
     ' Cancella Fattura Ricevuta: received invoice 1 of March 2025 picked, its supplier and rows shown, then
@@ -510,8 +516,8 @@ Public Class Fatture
         Assert.GreaterOrEqual(Pdf(cartella, 2), 2, "PDF")
     End Sub
 
-    ' Modifica Ricevuta Fiscale: receipt 1 of March 2025 picked, a row added, the payment changed, the preview
-    ' looked at, then MODIFICA.
+    ' Modifica Ricevuta Fiscale: receipt 1 of March 2025 picked, a row added, the payment changed, its client
+    ' taken Da Anagrafica, the preview looked at, then MODIFICA.
     <Test>
     Public Sub ModRicevutaFiscaleModificaRigheEPagamento()
         ModificaRicevuta(False)
@@ -541,6 +547,7 @@ Public Class Fatture
             Assert.AreEqual("Verdi", Casella(form, "TextBox19").Text)
             Riga(form, "1", "Astuccio", "10", "22", "0")
             Scegli(form, "ComboBox4", "Bonifico")
+            CType(Casella(form, "CheckBox2"), CheckBox).Checked = True ' Da Anagrafica
             Clic(form, "Button7") ' ANTEPRIMA
             Clic(form, "Button6") ' MODIFICA
             Assert.AreEqual(1, anteprime.Count)
@@ -551,6 +558,7 @@ Public Class Fatture
         Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
         Assert.AreEqual("1|10|3|2025|Bonifico", Leggi(remoto, "SELECT Numero,Giorno,Mese,Anno,Pagamento FROM RicevuteFiscali"))
         Assert.AreEqual("Montatura|2|100" & vbLf & "Astuccio|1|10", Leggi(remoto, "SELECT Descrizione,Quantità,PrezzoUni FROM ContenutoRicevutaFiscale ORDER BY ID"))
+        Assert.AreEqual("Verdi|Anna|VRDNNA", Leggi(remoto, "SELECT Cognome,Nome,CF FROM ClienteRicevutaFiscale"))
     End Sub
 
     ' Cancella Ricevuta Fiscale: receipt 1 of March 2025 picked, its client and rows shown, then ELIMINA,

@@ -50,7 +50,7 @@ Partial Public Class DelFattura
         Comando = New OleDbCommand(Comando4, objConnection)
         ' CLIENTE runs parallel to the combo items. A SelectedIndex of -1 raises an error and
         ' jumps to Err_Gestione.
-        Comando.Parameters.AddWithValue("@ID", CLIENTE(ComboBox1.SelectedIndex))
+        Comando.Parameters.AddWithValue("@ID", CLIENTE(ComboBox8.SelectedIndex))
         Dati = Comando.ExecuteReader()
         Dati.Read()
         TextBox20.Text = Dati(1).ToString
@@ -64,7 +64,7 @@ Partial Public Class DelFattura
         TextBox18.Text = Dati(11).ToString
         TextBox8.Text = Dati(17).ToString
         TextBox9.Text = Dati(4).ToString
-        TextBox6.Text = CLIENTE(ComboBox1.SelectedIndex)
+        TextBox6.Text = CLIENTE(ComboBox8.SelectedIndex)
         TextBox22.Text = Dati(31).ToString
         Dati.Close()
 

@@ -48,8 +48,8 @@ Partial Public Class DelFatturaR
         Dim objCommand As System.Data.OleDb.OleDbCommand
         Dim objReader As System.Data.OleDb.OleDbDataReader
 
-        ' CLIENTE runs parallel to the ComboBox1 items, so SelectedIndex gives the supplier ID.
-        Query = "SELECT * FROM Fornitori WHERE ID=" & CLIENTE(ComboBox1.SelectedIndex) & ""
+        ' CLIENTE runs parallel to the ComboBox8 items, so SelectedIndex gives the supplier ID.
+        Query = "SELECT * FROM Fornitori WHERE ID=" & CLIENTE(ComboBox8.SelectedIndex) & ""
         objCommand = New System.Data.OleDb.OleDbCommand(Query, objConnection)
         objReader = objCommand.ExecuteReader()
 
@@ -66,7 +66,7 @@ Partial Public Class DelFatturaR
         TextBox18.Text = objReader(11).ToString
         TextBox8.Text = objReader(17).ToString
         TextBox9.Text = objReader(4).ToString
-        TextBox6.Text = CLIENTE(ComboBox1.SelectedIndex)
+        TextBox6.Text = CLIENTE(ComboBox8.SelectedIndex)
         TextBox22.Text = objReader(31).ToString
         objReader.Close()
 

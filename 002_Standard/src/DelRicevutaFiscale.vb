@@ -332,7 +332,7 @@ Routine_Error:
         End If
         ' The ID is concatenated as a number. CLIENTE is indexed by the selected position, so
         ' nothing must be selected-index -1 here.
-        sql = "SELECT * FROM Anagrafica WHERE ID=" & CLIENTE(ComboBox1.SelectedIndex) & ""
+        sql = "SELECT * FROM Anagrafica WHERE ID=" & CLIENTE(ComboBox8.SelectedIndex) & ""
         objCmd = New OleDbCommand(sql, objConnection)
         objReader = objCmd.ExecuteReader()
         objReader.Read()
@@ -348,7 +348,7 @@ Routine_Error:
         TextBox18.Text = objReader(11).ToString
         TextBox8.Text = objReader(17).ToString
         TextBox9.Text = objReader(4).ToString
-        TextBox6.Text = CLIENTE(ComboBox1.SelectedIndex)
+        TextBox6.Text = CLIENTE(ComboBox8.SelectedIndex)
         TextBox22.Text = objReader(31).ToString
         objReader.Close()
         ' OLE DB matches "?" by position. The AddWithValue calls must stay in the order Numero,

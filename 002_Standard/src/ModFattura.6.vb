@@ -210,11 +210,10 @@ Partial Public Class ModFattura
             réponse1_5 = xcomando.ExecuteReader
             réponse1_5.Read()
 
-            ' These are column positions in Anagrafica. Name and surname are read out of column
-            ' order, and the province comes from column 31.
+            ' These are column positions in Anagrafica; the province comes from column 31.
             RagSociale_F = réponse1_5.Item(1).ToString()
-            Cognome_F = réponse1_5.Item(3).ToString()
-            Nome_F = réponse1_5.Item(2).ToString()
+            Cognome_F = réponse1_5.Item(2).ToString()
+            Nome_F = réponse1_5.Item(3).ToString()
             Via_F = réponse1_5.Item(8).ToString()
             N_F = réponse1_5.Item(9).ToString()
             Cap_F = réponse1_5.Item(10).ToString()

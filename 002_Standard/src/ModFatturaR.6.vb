@@ -172,7 +172,7 @@ Partial Public Class ModFatturaR
         CMD28.Parameters.AddWithValue("?", IDF)
         DAP28 = CMD28.ExecuteScalar
 
-        F1 = "SELECT count(*) FROM Fornitori WHERE ID=" & CLIENTE(ComboBox1.SelectedIndex) & ""
+        F1 = "SELECT count(*) FROM Fornitori WHERE ID=" & CLIENTE(ComboBox8.SelectedIndex) & ""
         CMD2 = New OleDbCommand(F1, objConnection)
         REAL2 = CMD2.ExecuteReader
         REAL2.Read()
@@ -182,15 +182,15 @@ Partial Public Class ModFatturaR
         ' evaluates both sides, unlike AndAlso.
         If REAL2(0) = 1 And CheckBox2.Checked = True Then
 
-            F1 = "SELECT * FROM Fornitori WHERE ID=" & CLIENTE(ComboBox1.SelectedIndex) & ""
+            F1 = "SELECT * FROM Fornitori WHERE ID=" & CLIENTE(ComboBox8.SelectedIndex) & ""
             CMD2 = New OleDbCommand(F1, objConnection)
             REAL2A = CMD2.ExecuteReader
             REAL2A.Read()
             ' The ordinals are not in ascending order. Each one is tied to a specific Fornitori
             ' column, so a schema change silently shifts the values.
             NB = REAL2A(1).ToString
-            CO = REAL2A(3).ToString
-            NO = REAL2A(2).ToString
+            CO = REAL2A(2).ToString
+            NO = REAL2A(3).ToString
             NI = REAL2A(8).ToString
             NVIA = REAL2A(9).ToString
             NN = REAL2A(10).ToString

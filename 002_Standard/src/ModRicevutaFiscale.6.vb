@@ -133,21 +133,21 @@ Partial Public Class ModRicevutaFiscale
         ADO2 = New OleDbCommand(strsql9, objConnection)
         IF22 = ADO2.ExecuteScalar()
         'DATI CLIENTE
-        strsql9 = "SELECT count(*) FROM Anagrafica WHERE ID=" & CLIENTE(ComboBox1.SelectedIndex) & ""
+        strsql9 = "SELECT count(*) FROM Anagrafica WHERE ID=" & CLIENTE(ComboBox8.SelectedIndex) & ""
         Dim COM2 As OleDbCommand
         COM2 = New OleDbCommand(strsql9, objConnection)
         Dim ADO1 As OleDbDataReader
         ADO1 = COM2.ExecuteReader
         ADO1.Read()
         If ADO1(0) = 1 And CheckBox2.Checked = True Then
-            strsql9 = "SELECT * FROM Anagrafica WHERE ID=" & CLIENTE(ComboBox1.SelectedIndex) & ""
+            strsql9 = "SELECT * FROM Anagrafica WHERE ID=" & CLIENTE(ComboBox8.SelectedIndex) & ""
             COM = New OleDbCommand(strsql9, objConnection)
             ADOR7 = COM.ExecuteReader()
             ADOR7.Read()
             'CAMPI DATI CLIENTE 
             DESTINATARIO = ADOR7(1).ToString
-            COGNOME = ADOR7(3).ToString
-            NOME = ADOR7(2).ToString
+            COGNOME = ADOR7(2).ToString
+            NOME = ADOR7(3).ToString
             INDIRIZZO = ADOR7(8).ToString
             NUMERO = ADOR7(9).ToString
             CAP = ADOR7(10).ToString

@@ -46,7 +46,7 @@ Partial Public Class VisualFattura
         command3.Parameters.AddWithValue("@Numero", Me.ComboBox7.Text)
         command3.Parameters.AddWithValue("@Giorno", GIORNO)
         command3.Parameters.AddWithValue("@Mese", Me.ComboBox9.Text)
-        command3.Parameters.AddWithValue("@Anno", Me.ComboBox9.Text)
+        command3.Parameters.AddWithValue("@Anno", Me.ComboBox1.Text)
         command3.Parameters.AddWithValue("@Pagamento", Me.ComboBox4.Text)
         command3.Parameters.AddWithValue("@ST", Me.TextBox15.Text)
         command3.Parameters.AddWithValue("@SIN", Me.TextBox16.Text)
@@ -99,7 +99,7 @@ Partial Public Class VisualFattura
         ' count of 0 (or more than 1) falls back to the values shown on the form.
         Dim sqlcheck As String = "SELECT count(*) FROM Anagrafica WHERE ID=?"
         Dim cmdCustcheck = New OleDbCommand(sqlcheck, objConnection)
-        cmdCustcheck.Parameters.AddWithValue("@ID", CLIENTE(Me.ComboBox1.SelectedIndex))
+        cmdCustcheck.Parameters.AddWithValue("@ID", CLIENTE(Me.ComboBox8.SelectedIndex))
         Dim Custcheck As System.Data.OleDb.OleDbDataReader
         Custcheck = cmdCustcheck.ExecuteReader()
         Custcheck.Read()
@@ -108,7 +108,7 @@ Partial Public Class VisualFattura
         If Custcheck(0) = 1 Then
             sql4 = "SELECT * FROM Anagrafica WHERE ID=?"
             Dim cmdCust8 = New OleDbCommand(sql4, objConnection)
-            cmdCust8.Parameters.AddWithValue("@ID", CLIENTE(Me.ComboBox1.SelectedIndex))
+            cmdCust8.Parameters.AddWithValue("@ID", CLIENTE(Me.ComboBox8.SelectedIndex))
             Dim cust8 As System.Data.OleDb.OleDbDataReader
             cust8 = cmdCust8.ExecuteReader()
             cust8.Read()
@@ -512,8 +512,8 @@ err_riempinumeri:
     Private Sub ComboBox9_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox9.SelectedIndexChanged
         If Me.ComboBox9.Text <> "Selezionare" Then
             Me.ComboBox7.Enabled = True
-            Call riempinumeri()
             Call cancellafattura()
+            Call riempinumeri()
         End If
     End Sub
 

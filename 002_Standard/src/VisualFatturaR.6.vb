@@ -82,7 +82,7 @@ Partial Public Class VisualFatturaR
         myCMD8.Parameters.AddWithValue("?", ComboBox7.Text)
         myCMD8.Parameters.AddWithValue("?", GIORNO)
         myCMD8.Parameters.AddWithValue("?", ComboBox9.Text)
-        myCMD8.Parameters.AddWithValue("?", ComboBox9.Text)
+        myCMD8.Parameters.AddWithValue("?", ComboBox1.Text)
         myCMD8.Parameters.AddWithValue("?", ComboBox4.Text)
         myCMD8.Parameters.AddWithValue("?", TextBox15.Text)
         myCMD8.Parameters.AddWithValue("?", TextBox16.Text)
@@ -126,7 +126,7 @@ Partial Public Class VisualFatturaR
 
         sq = "SELECT count(*) FROM Fornitori WHERE ID=?"
         myCMD6 = New OleDbCommand(sq, objConnection)
-        myCMD6.Parameters.AddWithValue("?", CLIENTE(ComboBox1.SelectedIndex))
+        myCMD6.Parameters.AddWithValue("?", CLIENTE(ComboBox8.SelectedIndex))
         myData2 = myCMD6.ExecuteReader
         myData2.Read()
 
@@ -136,7 +136,7 @@ Partial Public Class VisualFatturaR
             'SALVO DATI CLIENTI
             sq = "SELECT * FROM Fornitori WHERE ID=?"
             myCMD7 = New OleDbCommand(sq, objConnection)
-            myCMD7.Parameters.AddWithValue("?", CLIENTE(ComboBox1.SelectedIndex))
+            myCMD7.Parameters.AddWithValue("?", CLIENTE(ComboBox8.SelectedIndex))
             myData3 = myCMD7.ExecuteReader
             myData3.Read()
 
@@ -507,8 +507,8 @@ errore:
     Private Sub ComboBox9_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles ComboBox9.SelectedIndexChanged
         If ComboBox9.Text <> "Selezionare" Then
             ComboBox7.Enabled = True
-            riempinumeri()
             cancellafattura()
+            riempinumeri()
         End If
 
     End Sub

@@ -16,7 +16,7 @@ Partial Public Class VisualRicevutaFiscale
         Dim strSqlStatementFornitore As String
         Dim objDataReaderRifornitore As OleDbDataReader
 
-        strSqlStatementFornitore = "SELECT * FROM Anagrafica WHERE ID=" & CLIENTE(ComboBox1.SelectedIndex) & ""
+        strSqlStatementFornitore = "SELECT * FROM Anagrafica WHERE ID=" & CLIENTE(ComboBox8.SelectedIndex) & ""
         objCommandFornitore = New OleDbCommand(strSqlStatementFornitore, objConnection)
         objDataReaderRifornitore = objCommandFornitore.ExecuteReader()
         ' The result of Read is ignored. If no customer matches, reading a field raises an error,

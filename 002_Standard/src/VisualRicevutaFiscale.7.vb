@@ -211,7 +211,7 @@ Partial Public Class VisualRicevutaFiscale
         Comando6.Parameters.AddWithValue("?", ComboBox7.Text)
         Comando6.Parameters.AddWithValue("?", GIORNO)
         Comando6.Parameters.AddWithValue("?", ComboBox9.Text)
-        Comando6.Parameters.AddWithValue("?", ComboBox9.Text)
+        Comando6.Parameters.AddWithValue("?", ComboBox1.Text)
         Comando6.Parameters.AddWithValue("?", ComboBox4.Text)
         Comando6.Parameters.AddWithValue("?", TextBox15.Text)
         Comando6.Parameters.AddWithValue("?", TextBox16.Text)
@@ -262,7 +262,7 @@ Partial Public Class VisualRicevutaFiscale
         Comando10 = New OleDbCommand(query2, objConnection)
         ' The same key is used here and in the fetch below, so both queries look at the same
         ' customer record.
-        Comando10.Parameters.AddWithValue("?", CLIENTE(ComboBox1.SelectedIndex))
+        Comando10.Parameters.AddWithValue("?", CLIENTE(ComboBox8.SelectedIndex))
         ' dtr4 stays open through the rest of the method and is closed only near the end.
         dtr4 = Comando10.ExecuteReader
         dtr4.Read()
@@ -274,7 +274,7 @@ Partial Public Class VisualRicevutaFiscale
             'PRENDO I DATI DEL CLIENTE
             query2 = "SELECT * FROM Anagrafica WHERE ID=?"
             Comando3 = New OleDbCommand(query2, objConnection)
-            Comando3.Parameters.AddWithValue("?", CLIENTE(ComboBox1.SelectedIndex))
+            Comando3.Parameters.AddWithValue("?", CLIENTE(ComboBox8.SelectedIndex))
             dtr2 = Comando3.ExecuteReader
             dtr2.Read()
             Nome = dtr2(1).ToString
@@ -624,9 +624,9 @@ L0:
             ' The number combo is enabled first. riempinumeri disables it again when the month has
             ' no receipts.
             ComboBox7.Enabled = True
-            riempinumeri()
             'pulisce la griglia
             cancellafattura()
+            riempinumeri()
         End If
     End Sub
 

@@ -47,7 +47,7 @@ Partial Public Class zDelFattura
         Dim objReader As MySqlDataReader
         ' lettura dati
 REM RICERCO LA SCHEDA DEL CLIENTE SELEZIONATO NELLA COMBO 
-        sSQL = "SELECT * FROM Anagrafica WHERE ID=" & CLIENTE(ComboBox1.SelectedIndex) & ""
+        sSQL = "SELECT * FROM Anagrafica WHERE ID=" & CLIENTE(ComboBox8.SelectedIndex) & ""
         objCommand = New MySqlCommand(sSQL, objConnectionbis)
         objReader = objCommand.ExecuteReader()
         objReader.Read()
@@ -63,7 +63,7 @@ REM RICERCO LA SCHEDA DEL CLIENTE SELEZIONATO NELLA COMBO
         TextBox18.Text = objReader.Item(11).ToString
         TextBox8.Text = objReader.Item(17).ToString
         TextBox9.Text = objReader.Item(4).ToString
-        TextBox6.Text = CLIENTE(ComboBox1.SelectedIndex)
+        TextBox6.Text = CLIENTE(ComboBox8.SelectedIndex)
         TextBox22.Text = objReader.Item(31).ToString
         ' Each reader must be closed before the next command runs on this connection.
         objReader.Close()

@@ -48,8 +48,8 @@ Partial Public Class zDelFatturaR
         StringaSql = "SELECT * FROM Fornitori WHERE ID=@ID"
 
         Dim objCommand As New MySqlCommand(StringaSql, objConnectionbis)
-        ' CLIENTE is indexed in step with ComboBox1's items, so it must hold one ID per entry.
-        objCommand.Parameters.AddWithValue("@ID", CLIENTE(ComboBox1.SelectedIndex))
+        ' CLIENTE is indexed in step with ComboBox8's items, so it must hold one ID per entry.
+        objCommand.Parameters.AddWithValue("@ID", CLIENTE(ComboBox8.SelectedIndex))
         Dim objReader As MySqlDataReader = objCommand.ExecuteReader
 
         objReader.Read()
@@ -65,7 +65,7 @@ Partial Public Class zDelFatturaR
         TextBox18.Text = objReader(11).ToString
         TextBox8.Text = objReader(17).ToString
         TextBox9.Text = objReader(4).ToString
-        TextBox6.Text = CLIENTE(ComboBox1.SelectedIndex)
+        TextBox6.Text = CLIENTE(ComboBox8.SelectedIndex)
         TextBox22.Text = objReader(31).ToString
         ' A MySqlConnection allows only one open reader, so each reader is closed before the next
         ' command runs.

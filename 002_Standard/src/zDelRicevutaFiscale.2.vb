@@ -48,9 +48,9 @@ Partial Public Class zDelRicevutaFiscale
         Dim MyData As MySqlDataReader
         Dim MyData1 As MySqlDataReader
         Dim MyData2 As MySqlDataReader
-        ' CLIENTE must hold one ID per ComboBox1 entry in the same order; with no selection the
+        ' CLIENTE must hold one ID per ComboBox8 entry in the same order; with no selection the
         ' index is -1 and the error path runs.
-        Dim SQLQuery As String = "SELECT * FROM Anagrafica WHERE ID=" & CLIENTE(ComboBox1.SelectedIndex) & ""
+        Dim SQLQuery As String = "SELECT * FROM Anagrafica WHERE ID=" & CLIENTE(ComboBox8.SelectedIndex) & ""
         comando = New MySqlCommand(SQLQuery, objConnectionbis)
         MyData = comando.ExecuteReader
         ' If no row is found, reading a column raises an error that is handled at L0.
@@ -66,7 +66,7 @@ Partial Public Class zDelRicevutaFiscale
         TextBox18.Text = MyData(11).ToString
         TextBox8.Text = MyData(17).ToString
         TextBox9.Text = MyData(4).ToString
-        TextBox6.Text = CLIENTE(ComboBox1.SelectedIndex)
+        TextBox6.Text = CLIENTE(ComboBox8.SelectedIndex)
         TextBox22.Text = MyData(31).ToString
         MyData.Close()
 

@@ -208,10 +208,10 @@ Partial Public Class zModFattura
             drP4 = objcmdP4.ExecuteReader
             drP4.Read()
 
-            ' Anagrafica is read by position. Note that Nome is column 2 and Cognome is column 3.
+            ' Anagrafica is read by position.
             RagSociale = drP4.Item(1).ToString
-            Cognome = drP4.Item(3).ToString
-            Nome = drP4.Item(2).ToString
+            Cognome = drP4.Item(2).ToString
+            Nome = drP4.Item(3).ToString
             Via2 = drP4.Item(8).ToString
             N = drP4.Item(9).ToString
             CAP2 = drP4.Item(10).ToString

@@ -159,9 +159,9 @@ Partial Public Class zModFatturaR
         ComSele.Parameters.AddWithValue("@Logo", logo)
         RispostaSele = ComSele.ExecuteScalar
 
-        ' CLIENTE must have an entry at the current ComboBox1.SelectedIndex, because the Fornitori
+        ' CLIENTE must have an entry at the current ComboBox8.SelectedIndex, because the Fornitori
         ' ID is taken from that slot.
-        sql = "SELECT count(*) FROM Fornitori WHERE ID=" & CLIENTE(ComboBox1.SelectedIndex) & ""
+        sql = "SELECT count(*) FROM Fornitori WHERE ID=" & CLIENTE(ComboBox8.SelectedIndex) & ""
         RichiestaCliente = New MySql.Data.MySqlClient.MySqlCommand(sql, objConnection)
         RispostaCliente = RichiestaCliente.ExecuteReader
         RispostaCliente.Read()
@@ -172,7 +172,7 @@ Partial Public Class zModFatturaR
         ' exactly one row matches and CheckBox2 is ticked. Otherwise the warning appears and the
         ' values currently shown in the form are saved.
         If aaa = 1 And CheckBox2.Checked = True Then
-            sql = "SELECT * FROM Fornitori WHERE ID=" & CLIENTE(ComboBox1.SelectedIndex) & ""
+            sql = "SELECT * FROM Fornitori WHERE ID=" & CLIENTE(ComboBox8.SelectedIndex) & ""
             RichiestaCliente = New MySql.Data.MySqlClient.MySqlCommand(sql, objConnection)
             RispostaCliente = RichiestaCliente.ExecuteReader
 
@@ -180,8 +180,8 @@ Partial Public Class zModFatturaR
             ' Fornitori is also read by ordinal. Column 31 feeds the Provincia field, and nome2 is
             ' overwritten here with the customer's name in place of the issuer's.
             ragsoc = RispostaCliente.Item(1).ToString
-            cognome = RispostaCliente.Item(3).ToString
-            nome2 = RispostaCliente.Item(2).ToString
+            cognome = RispostaCliente.Item(2).ToString
+            nome2 = RispostaCliente.Item(3).ToString
             via = RispostaCliente.Item(8).ToString
             n = RispostaCliente.Item(9).ToString
             cap = RispostaCliente.Item(10).ToString

@@ -159,7 +159,7 @@ Partial Public Class zModRicevutaFiscale
 
         Dim esistericercato4 As Integer
 
-        sq = "SELECT count(*) FROM Anagrafica WHERE ID=" & CLIENTE(ComboBox1.SelectedIndex) & ""
+        sq = "SELECT count(*) FROM Anagrafica WHERE ID=" & CLIENTE(ComboBox8.SelectedIndex) & ""
         Dim CMDRW = New MySqlCommand(sq, objConnection)
         Dim drr = CMDRW.ExecuteReader()
         drr.Read()
@@ -198,7 +198,7 @@ Partial Public Class zModRicevutaFiscale
             RPPROVINCIA = ""
 
 
-            sq = "SELECT * FROM Anagrafica WHERE ID=" & CLIENTE(ComboBox1.SelectedIndex) & ""
+            sq = "SELECT * FROM Anagrafica WHERE ID=" & CLIENTE(ComboBox8.SelectedIndex) & ""
 
             Dim STP10 As MySqlCommand
             Dim drcerca As MySqlDataReader
@@ -211,8 +211,8 @@ Partial Public Class zModRicevutaFiscale
             ' Anagrafica is also read by position. Changing an index here means checking the
             ' parameter list below that consumes it.
             RPNOME = drcerca(1).ToString()
-            RPCOGNOME = drcerca(3).ToString()
-            RPPATENTE = drcerca(2).ToString()
+            RPCOGNOME = drcerca(2).ToString()
+            RPPATENTE = drcerca(3).ToString()
             RPVIA = drcerca(8).ToString()
             RPNUM = drcerca(9).ToString()
             RPCAP = drcerca(10).ToString()

@@ -106,12 +106,12 @@ Partial Public Class zVisualFattura
         leggifattura = comando.ExecuteScalar
 
         'Inserisco Dati Fatturazione
-        Mysql = "SELECT count(*) FROM Anagrafica WHERE ID=" & CLIENTE(ComboBox1.SelectedIndex) & ""
+        Mysql = "SELECT count(*) FROM Anagrafica WHERE ID=" & CLIENTE(ComboBox8.SelectedIndex) & ""
         comando = New MySqlCommand(Mysql, objConnection)
         leggiconta = comando.ExecuteReader
         leggiconta.Read()
         If leggiconta.Item(0) = 1 Then
-            Mysql = "SELECT * FROM Anagrafica WHERE ID=" & CLIENTE(ComboBox1.SelectedIndex) & ""
+            Mysql = "SELECT * FROM Anagrafica WHERE ID=" & CLIENTE(ComboBox8.SelectedIndex) & ""
             comando = New MySqlCommand(Mysql, objConnection)
             leggi = comando.ExecuteReader
             leggi.Read()

@@ -75,7 +75,7 @@ Partial Public Class zVisualFatturaR
         '######  Aggiornamento Dati Cliente  ######
         mysql = "SELECT count(*) FROM Fornitori WHERE ID=@ID"
         Dim objCommand7 As New MySqlCommand(mysql, objConnection)
-        objCommand7.Parameters.AddWithValue("@ID", CLIENTE(ComboBox1.SelectedIndex))
+        objCommand7.Parameters.AddWithValue("@ID", CLIENTE(ComboBox8.SelectedIndex))
         Dim objReader7 As MySqlDataReader
         objReader7 = objCommand7.ExecuteReader()
         objReader7.Read()
@@ -86,7 +86,7 @@ Partial Public Class zVisualFatturaR
             ' 11. A change to the Fornitori layout must keep these indices in step.
             mysql = "SELECT * FROM Fornitori WHERE ID=@ID"
             Dim objCommand6 As New MySqlCommand(mysql, objConnection)
-            objCommand6.Parameters.AddWithValue("@ID", CLIENTE(ComboBox1.SelectedIndex))
+            objCommand6.Parameters.AddWithValue("@ID", CLIENTE(ComboBox8.SelectedIndex))
             Dim objReader6 As MySqlDataReader
             objReader6 = objCommand6.ExecuteReader()
             objReader6.Read()

@@ -85,8 +85,8 @@ errore:
         ' The placeholder text is skipped, so the list is rebuilt only for a real month.
         If ComboBox9.Text <> "Selezionare" Then
             ComboBox7.Enabled = True
-            riempinumeri()
             cancellafattura()
+            riempinumeri()
         End If
     End Sub
 

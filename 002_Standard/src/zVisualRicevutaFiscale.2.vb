@@ -36,7 +36,7 @@ Partial Public Class zVisualRicevutaFiscale
         End If
 
         Dim Cerca As String
-        Cerca = "SELECT * FROM Anagrafica WHERE ID=" & CLIENTE(ComboBox1.SelectedIndex) & ""
+        Cerca = "SELECT * FROM Anagrafica WHERE ID=" & CLIENTE(ComboBox8.SelectedIndex) & ""
         Dim objCommand1 As New MySqlCommand(Cerca, objConnection)
         Dim objreaderstato1 As MySqlDataReader
         objreaderstato1 = objCommand1.ExecuteReader()

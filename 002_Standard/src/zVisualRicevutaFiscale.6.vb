@@ -51,7 +51,7 @@ Partial Public Class zVisualRicevutaFiscale
         cmdup = New MySqlCommand(str5, objConnection)
         cmdup.Parameters.AddWithValue("@numero", ComboBox7.Text)
         cmdup.Parameters.AddWithValue("@mese", ComboBox9.Text)
-        cmdup.Parameters.AddWithValue("@anno", ComboBox9.Text)
+        cmdup.Parameters.AddWithValue("@anno", ComboBox1.Text)
         cmdup.Parameters.AddWithValue("@pagamento", ComboBox4.Text)
         cmdup.Parameters.AddWithValue("@st", TextBox15.Text)
         cmdup.Parameters.AddWithValue("@sin", TextBox16.Text)
@@ -89,14 +89,14 @@ Partial Public Class zVisualRicevutaFiscale
         cmdint.Parameters.AddWithValue("@reg", reg)
         cmdint.Parameters.AddWithValue("@logo", logo)
         daint = cmdint.ExecuteScalar
-        str5 = "SELECT count(*) FROM Anagrafica WHERE ID=" & CLIENTE(ComboBox1.SelectedIndex) & ""
+        str5 = "SELECT count(*) FROM Anagrafica WHERE ID=" & CLIENTE(ComboBox8.SelectedIndex) & ""
         cmdcount = New MySqlCommand(str5, objConnection)
         drcount = cmdcount.ExecuteReader
         drcount.Read()
         If drcount.Item(0) = 1 Then
             ' Anagrafica is also read by position, with the province at column 31 and the country
             ' at column 11, so a change to that table's column order changes what is written here.
-            str5 = "SELECT * FROM Anagrafica WHERE ID=" & CLIENTE(ComboBox1.SelectedIndex) & ""
+            str5 = "SELECT * FROM Anagrafica WHERE ID=" & CLIENTE(ComboBox8.SelectedIndex) & ""
             cmdcli = New MySqlCommand(str5, objConnection)
             drcli = cmdcli.ExecuteReader
             drcli.Read()

@@ -68,8 +68,8 @@ Partial Public Class zVisualRicevutaFiscale
         ' "Selezionare" is the placeholder text. Choosing it loads nothing.
         If ComboBox9.Text <> "Selezionare" Then
             ComboBox7.Enabled = True
-            riempinumeri()
             cancellafattura()
+            riempinumeri()
         End If
     End Sub
 
