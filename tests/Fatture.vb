@@ -295,9 +295,10 @@ Public Class Fatture
         Assert.GreaterOrEqual(Pdf(cartella, 1), 1, "PDF")
     End Sub
 
-    ' Registra Fattura Ricevuta: the second supplier picked, two rows, the supplier's own number and the
-    ' payment given, then EMETTI FATTURA: header, supplier, rows and rates written under register number 1
-    ' of the year, and the next number offered.
+    ' Registra Fattura Ricevuta: the second supplier picked and its data opened (Modifica Dati Fornitore, on
+    ' the supplier picked in the register), two rows, the supplier's own number and the payment given, then
+    ' EMETTI FATTURA: header, supplier, rows and rates written under register number 1 of the year, and
+    ' the next number offered.
     <Test>
     Public Sub InsFatturaRRegistraUnaFatturaConDueRighe()
         RegistraFatturaRicevuta(False)
@@ -315,12 +316,19 @@ Public Class Fatture
             If remoto Then PassaAMySql(principale)
             Scrivi(remoto, DatiSocietari & DueFornitori & Tabelle)
             messaggi.Clear()
+            Premi(principale, "AnagraficaFornitoriToolStripMenuItem")
+            Dim registro As DataGridView = Casella(Modulo(If(remoto, "zAnagraficaFornitori", "AnagraficaFornitori")), "DataGridView1")
+            registro.CurrentCell = registro.Rows.Cast(Of DataGridViewRow).Single(Function(r) r.Cells(1).Value = "Montature Spa").Cells(1)
             Premi(principale, "ToolStripMenuItem12")
             Dim form As Form = Modulo(If(remoto, "zInsFatturaR", "InsFatturaR"))
             Attendi(Function() form.Visible)
             Assert.AreEqual("1", Casella(form, "TextBox1").Text)
             Scegli(form, "ComboBox1", "Montature Spa")
             Assert.AreEqual("02222222222", Casella(form, "TextBox8").Text)
+            Clic(form, "Button3") ' Modifica Dati Fornitore
+            Dim fornitore As Form = Modulo(If(remoto, "zModFornitore", "ModFornitore"))
+            Assert.AreEqual("Montature Spa", Casella(fornitore, "TextBox1").Text)
+            fornitore.Close()
             Riga(form, "2", "Montatura", "50", "22", "0")
             Riga(form, "1", "Astuccio", "10", "22", "0")
             Casella(form, "TextBox24").Text = "F-88"

@@ -118,6 +118,10 @@ Errore:
         Button6.Enabled = DataGridView1.RowCount > 0 And ComboBox4.Text <> ""
     End Sub
 
+    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
+        zModFornitore.Show()
+    End Sub
+
     ''' <summary>
     ''' A row can be inserted once it has its unit, quantity, description, price and rate, and a
     ''' discount no larger than its amount (a negative price lifts that limit).
