@@ -65,7 +65,7 @@ Public Class Fatture
     End Sub
 
     Private Sub EmettiFattura(ByVal remoto As Boolean)
-        Dim cartella As String = ""
+        Dim pdf As String() = {}
         Dim messaggi As New List(Of String)
         Dim principale As Standard.Principale = Accedi(messaggi)
         Dim anteprime As New List(Of String)
@@ -92,8 +92,7 @@ Public Class Fatture
             Assert.AreEqual("300,00|366,00|50,00|54,90", String.Join("|", {righe.Rows(0).Cells(5).Value, righe.Rows(0).Cells(8).Value, righe.Rows(1).Cells(5).Value, righe.Rows(1).Cells(8).Value}))
             CType(Casella(form, "ComboBox4"), ComboBox).SelectedIndex = 0
             Clic(form, "Button7") ' ANTEPRIMA
-            cartella = Stampante()
-            Clic(form, "Button6") ' EMETTI
+            pdf = StampaPdf(Sub() Clic(form, "Button6"), 2) ' EMETTI
             Assert.AreEqual({"Fattura emessa", "Si desidera stampare 2 copie della fattura appena emessa?"}, messaggi.Skip(1).ToArray())
             StringAssert.EndsWith("La fattura sarà emessa con i dati visualizzati.", messaggi(0))
             Assert.AreEqual(1, anteprime.Count)
@@ -106,7 +105,7 @@ Public Class Fatture
         Assert.AreEqual("Verdi|Anna", Leggi(remoto, "SELECT Cognome,Nome FROM ClienteFattura"))
         Assert.AreEqual("Montatura|3|100|0.22" & vbLf & "Lente|1|50|0.22", Leggi(remoto, "SELECT Descrizione,Quantità,PrezzoUni,AliquotaIVA FROM ContenutoFattura ORDER BY ID"))
         Assert.AreEqual("1", Leggi(remoto, "SELECT count(*) FROM IvaFatture"))
-        Assert.GreaterOrEqual(Pdf(cartella, 2), 2, "PDF")
+        Assert.GreaterOrEqual(pdf.Length, 2, "PDF")
     End Sub
 
     ' Emetti Fattura IMMEDIATA: a row at 4% VAT (on the Access files tagged with the Sistema TS expense
@@ -260,11 +259,9 @@ Public Class Fatture
     End Sub
 
     Private Sub ListaFatture(ByVal remoto As Boolean)
-        Dim cartella As String = ""
+        Dim pdf As String() = {}
         Dim messaggi As New List(Of String)
         Dim principale As Standard.Principale = Accedi(messaggi)
-        Dim anteprime As New List(Of String)
-        Dim timer As Timer = ChiudiAnteprime(anteprime, True)
         Try
             If remoto Then PassaAMySql(principale)
             Scrivi(remoto, DatiSocietari & DueClienti & Tabelle & UnaFattura)
@@ -278,9 +275,7 @@ Public Class Fatture
             Invoca(lista, "OnMouseClick", New MouseEventArgs(MouseButtons.Left, 1, 10, 30, 0))
             Dim righe As DataGridView = Casella(form, "DataGridView1")
             Assert.AreEqual("Montatura", righe.Rows(0).Cells(3).Value)
-            cartella = Stampante()
-            Clic(form, "Button7") ' ANTEPRIMA, then its Stampa
-            Assert.AreEqual(1, anteprime.Count)
+            pdf = StampaPdf(Sub() Clic(form, "Button7")) ' ANTEPRIMA, then its Stampa
             If Not remoto Then
                 Clic(form, "Button2") ' Genera Fattura Elettronica (on the Access files only)
                 Assert.AreEqual({"Salvare il documento Fttura Elettronica N°:1, Anno:2025?", "La Fattura è stata Generata in formato Elettronico."}, messaggi.ToArray())
@@ -288,11 +283,10 @@ Public Class Fatture
             End If
             Assert.AreEqual(0, messaggi.Count - If(remoto, 0, 2), String.Join(" / ", messaggi))
         Finally
-            timer.Stop()
             Esci(principale)
         End Try
         Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
-        Assert.GreaterOrEqual(Pdf(cartella, 1), 1, "PDF")
+        Assert.GreaterOrEqual(pdf.Length, 1, "PDF")
     End Sub
 
     ' Registra Fattura Ricevuta: the second supplier picked and its data opened (Modifica Dati Fornitore, on
@@ -449,11 +443,9 @@ Public Class Fatture
     End Sub
 
     Private Sub ListaFattureRicevute(ByVal remoto As Boolean)
-        Dim cartella As String = ""
+        Dim pdf As String() = {}
         Dim messaggi As New List(Of String)
         Dim principale As Standard.Principale = Accedi(messaggi)
-        Dim anteprime As New List(Of String)
-        Dim timer As Timer = ChiudiAnteprime(anteprime, True)
         Try
             If remoto Then PassaAMySql(principale)
             Scrivi(remoto, DatiSocietari & DueFornitori & Tabelle & UnaFatturaRicevuta)
@@ -467,16 +459,13 @@ Public Class Fatture
             lista.CurrentCell = lista.Rows(0).Cells(0)
             Invoca(lista, "OnMouseClick", New MouseEventArgs(MouseButtons.Left, 1, 10, 30, 0))
             Assert.AreEqual("Lenti", CType(Casella(form, "DataGridView1"), DataGridView).Rows(0).Cells(3).Value)
-            cartella = Stampante()
-            Clic(form, "Button7") ' ANTEPRIMA, then its Stampa
-            Assert.AreEqual(1, anteprime.Count)
+            pdf = StampaPdf(Sub() Clic(form, "Button7")) ' ANTEPRIMA, then its Stampa
             Assert.AreEqual(0, messaggi.Count, String.Join(" / ", messaggi))
         Finally
-            timer.Stop()
             Esci(principale)
         End Try
         Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
-        Assert.GreaterOrEqual(Pdf(cartella, 1), 1, "PDF")
+        Assert.GreaterOrEqual(pdf.Length, 1, "PDF")
     End Sub
 
     ' Emetti Ricevuta Fiscale: a client picked, a row added with Ricava IVA and one tagged with the Sistema TS
@@ -492,7 +481,7 @@ Public Class Fatture
     End Sub
 
     Private Sub EmettiRicevuta(ByVal remoto As Boolean)
-        Dim cartella As String = ""
+        Dim pdf As String() = {}
         Dim messaggi As New List(Of String)
         Dim principale As Standard.Principale = Accedi(messaggi)
         Dim anteprime As New List(Of String)
@@ -509,8 +498,7 @@ Public Class Fatture
             Riga(form, "2", "Lenti", "50", "4", "0")
             CType(Casella(form, "ComboBox4"), ComboBox).SelectedIndex = 0
             Clic(form, "Button7") ' ANTEPRIMA
-            cartella = Stampante()
-            Clic(form, "Button6") ' EMETTI
+            pdf = StampaPdf(Sub() Clic(form, "Button6"), 2) ' EMETTI
             Assert.Contains("Si desidera stampare 2 copie della Rivevuta Fiscale appena emessa?", messaggi)
             Assert.AreEqual(1, anteprime.Count)
         Finally
@@ -521,7 +509,7 @@ Public Class Fatture
         Assert.AreEqual("1|Contanti", Leggi(remoto, "SELECT Numero,Pagamento FROM RicevuteFiscali"))
         Assert.AreEqual("Verdi|Anna", Leggi(remoto, "SELECT Cognome,Nome FROM ClienteRicevutaFiscale"))
         Assert.AreEqual("Montatura|1|100" & vbLf & "Lenti|2|50", Leggi(remoto, "SELECT Descrizione,Quantità,PrezzoUni FROM ContenutoRicevutaFiscale ORDER BY ID"))
-        Assert.GreaterOrEqual(Pdf(cartella, 2), 2, "PDF")
+        Assert.GreaterOrEqual(pdf.Length, 2, "PDF")
     End Sub
 
     ' Modifica Ricevuta Fiscale: receipt 1 of March 2025 picked, a row added, the payment changed, its client
@@ -621,11 +609,9 @@ Public Class Fatture
     End Sub
 
     Private Sub ListaRicevute(ByVal remoto As Boolean)
-        Dim cartella As String = ""
+        Dim pdf As String() = {}
         Dim messaggi As New List(Of String)
         Dim principale As Standard.Principale = Accedi(messaggi)
-        Dim anteprime As New List(Of String)
-        Dim timer As Timer = ChiudiAnteprime(anteprime, True)
         Try
             If remoto Then PassaAMySql(principale)
             Scrivi(remoto, DatiSocietari & DueClienti & Tabelle & UnaRicevuta)
@@ -640,16 +626,13 @@ Public Class Fatture
             lista.CurrentCell = lista.Rows(0).Cells(0)
             Invoca(lista, "OnMouseClick", New MouseEventArgs(MouseButtons.Left, 1, 10, 30, 0))
             Assert.AreEqual("Montatura", CType(Casella(form, "DataGridView1"), DataGridView).Rows(0).Cells(3).Value)
-            cartella = Stampante()
-            Clic(form, "Button7") ' ANTEPRIMA, then its Stampa
-            Assert.AreEqual(1, anteprime.Count)
+            pdf = StampaPdf(Sub() Clic(form, "Button7")) ' ANTEPRIMA, then its Stampa
             Assert.AreEqual(0, messaggi.Count, String.Join(" / ", messaggi))
         Finally
-            timer.Stop()
             Esci(principale)
         End Try
         Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
-        Assert.GreaterOrEqual(Pdf(cartella, 1), 1, "PDF")
+        Assert.GreaterOrEqual(pdf.Length, 1, "PDF")
     End Sub
 
     ' Contabilità > Numerazioni/Date: invoice 1 of 10 March 2025 found among the invoices of 2025, its day and
@@ -805,35 +788,13 @@ Public Class Fatture
         Clic(form, "Button5")
     End Sub
 
-    ' The printer stand-in set up to write its PDFs in a fresh folder, which is returned.
-    Private Shared Function Stampante() As String
-        Dim cartella As String = Path.Combine(Application.StartupPath, "Stampe")
-        If Directory.Exists(cartella) Then Directory.Delete(cartella, True)
-        EseguiStub("print", "setup", """" & cartella & """")
-        Return cartella
-    End Function
-
-    ' The number of PDFs in the folder, once quanti have come (or after a minute).
-    Private Shared Function Pdf(ByVal cartella As String, ByVal quanti As Integer) As Integer
-        Dim file As String() = {}
-        For i As Integer = 1 To 300
-            file = Directory.GetFiles(cartella, "*.pdf", SearchOption.AllDirectories)
-            If file.Length >= quanti Then Exit For
-            Threading.Thread.Sleep(200)
-        Next
-        Threading.Thread.Sleep(500)
-        Return file.Count(Function(f) Text.Encoding.ASCII.GetString(IO.File.ReadAllBytes(f), 0, 4) = "%PDF")
-    End Function
-
-    ' A timer that closes each print preview the program shows (its Chiudi button), recording it;
-    ' stampa, it presses the preview's Stampa first.
-    Private Shared Function ChiudiAnteprime(ByVal anteprime As List(Of String), Optional ByVal stampa As Boolean = False) As Timer
+    ' A timer that closes each print preview the program shows (its Chiudi button), recording it.
+    Private Shared Function ChiudiAnteprime(ByVal anteprime As List(Of String)) As Timer
         Dim timer As New Timer With {.Interval = 100}
         AddHandler timer.Tick, Sub()
                                    For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
                                        If f.GetType().Name = "PrintPreviewDialog" AndAlso f.Visible Then
                                            anteprime.Add(f.Text)
-                                           If stampa Then f.Controls.OfType(Of ToolStrip)().Single().Items("Stampa").PerformClick()
                                            f.Controls.OfType(Of ToolStrip)().Single().Items("Chiudi").PerformClick()
                                        End If
                                    Next
