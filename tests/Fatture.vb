@@ -65,7 +65,7 @@ Public Class Fatture
     End Sub
 
     Private Sub EmettiFattura(ByVal remoto As Boolean)
-        Dim cartella As String = ""
+        Dim pdf As String() = {}
         Dim messaggi As New List(Of String)
         Dim principale As Standard.Principale = Accedi(messaggi)
         Dim anteprime As New List(Of String)
@@ -92,8 +92,7 @@ Public Class Fatture
             Assert.AreEqual("300,00|366,00|50,00|54,90", String.Join("|", {righe.Rows(0).Cells(5).Value, righe.Rows(0).Cells(8).Value, righe.Rows(1).Cells(5).Value, righe.Rows(1).Cells(8).Value}))
             CType(Casella(form, "ComboBox4"), ComboBox).SelectedIndex = 0
             Clic(form, "Button7") ' ANTEPRIMA
-            cartella = Stampante()
-            Clic(form, "Button6") ' EMETTI
+            pdf = StampaPdf(Sub() Clic(form, "Button6"), 2) ' EMETTI
             Assert.AreEqual({"Fattura emessa", "Si desidera stampare 2 copie della fattura appena emessa?"}, messaggi.Skip(1).ToArray())
             StringAssert.EndsWith("La fattura sarà emessa con i dati visualizzati.", messaggi(0))
             Assert.AreEqual(1, anteprime.Count)
@@ -106,7 +105,7 @@ Public Class Fatture
         Assert.AreEqual("Verdi|Anna", Leggi(remoto, "SELECT Cognome,Nome FROM ClienteFattura"))
         Assert.AreEqual("Montatura|3|100|0.22" & vbLf & "Lente|1|50|0.22", Leggi(remoto, "SELECT Descrizione,Quantità,PrezzoUni,AliquotaIVA FROM ContenutoFattura ORDER BY ID"))
         Assert.AreEqual("1", Leggi(remoto, "SELECT count(*) FROM IvaFatture"))
-        Assert.GreaterOrEqual(Pdf(cartella, 2), 2, "PDF")
+        Assert.GreaterOrEqual(pdf.Length, 2, "PDF")
     End Sub
 
     ' Emetti Fattura IMMEDIATA: a row at 4% VAT (on the Access files tagged with the Sistema TS expense
@@ -152,7 +151,8 @@ Public Class Fatture
     End Sub
 
     ' Modifica Fattura: invoice 1 of March 2025 picked by year, month and number, a row added and the
-    ' first row modified, the payment changed, the preview looked at, then MODIFICA.
+    ' first row modified, the payment changed, the client taken Da Anagrafica, the preview looked at,
+    ' then MODIFICA.
     <Test>
     Public Sub ModFatturaModificaRigheEPagamento()
         ModificaFattura(False)
@@ -187,9 +187,10 @@ Public Class Fatture
             Casella(form, "TextBox10").Text = "3"
             Clic(form, "Button2") ' Modifica riga
             Scegli(form, "ComboBox4", "Bonifico")
+            CType(Casella(form, "CheckBox2"), CheckBox).Checked = True ' Da Anagrafica
             Clic(form, "Button7") ' ANTEPRIMA
             Clic(form, "Button6") ' MODIFICA
-            Assert.AreEqual({"La fattura sarà emessa con i dati visualizzati del destinatario.", "Fattura modificata"}, messaggi.ToArray())
+            Assert.AreEqual({"Fattura modificata"}, messaggi.ToArray())
             Assert.AreEqual(1, anteprime.Count)
         Finally
             timer.Stop()
@@ -198,10 +199,11 @@ Public Class Fatture
         Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
         Assert.AreEqual("1|10|3|2025|Bonifico", Leggi(remoto, "SELECT Numero,Giorno,Mese,Anno,Pagamento FROM Fatture"))
         Assert.AreEqual("Montatura|3|100" & vbLf & "Astuccio|1|10", Leggi(remoto, "SELECT Descrizione,Quantità,PrezzoUni FROM ContenutoFattura ORDER BY ID"))
+        Assert.AreEqual("Verdi|Anna|VRDNNA", Leggi(remoto, "SELECT Cognome,Nome,CF FROM ClienteFattura"))
     End Sub
 
     ' Cancella Fattura: invoice 1 of March 2025 picked, its client and rows shown, printed, then ELIMINA,
-    ' answered Yes: the invoice, its rows and its Table01 row are gone.
+    ' answered Yes: the invoice is gone from every table its emit writes.
     <Test>
     Public Sub DelFatturaEliminaLaFattura()
         CancellaFattura(False)
@@ -219,7 +221,7 @@ Public Class Fatture
         Dim timer As Timer = ChiudiAnteprime(anteprime)
         Try
             If remoto Then PassaAMySql(principale)
-            Scrivi(remoto, DatiSocietari & DueClienti & Tabelle & UnaFattura)
+            Scrivi(remoto, DatiSocietari & DueClienti & Tabelle & UnaFattura & "INSERT INTO Table03 (Codice,CampoA1,Note1) VALUES ('1','','');")
             messaggi.Clear()
             Premi(principale, "ToolStripMenuItem4")
             Dim form As Form = Modulo(If(remoto, "zDelFattura", "DelFattura"))
@@ -239,7 +241,7 @@ Public Class Fatture
             Esci(principale)
         End Try
         Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
-        For Each tabella As String In {"Fatture", "ContenutoFattura", "Table01"}
+        For Each tabella As String In {"Fatture", "ContenutoFattura", "ClienteFattura", "IntestazioneFattura", "IvaFatture", "Table01", "Table03"}
             Assert.AreEqual("0", Leggi(remoto, "SELECT count(*) FROM " & tabella), tabella)
         Next
     End Sub
@@ -257,11 +259,9 @@ Public Class Fatture
     End Sub
 
     Private Sub ListaFatture(ByVal remoto As Boolean)
-        Dim cartella As String = ""
+        Dim pdf As String() = {}
         Dim messaggi As New List(Of String)
         Dim principale As Standard.Principale = Accedi(messaggi)
-        Dim anteprime As New List(Of String)
-        Dim timer As Timer = ChiudiAnteprime(anteprime, True)
         Try
             If remoto Then PassaAMySql(principale)
             Scrivi(remoto, DatiSocietari & DueClienti & Tabelle & UnaFattura)
@@ -275,9 +275,7 @@ Public Class Fatture
             Invoca(lista, "OnMouseClick", New MouseEventArgs(MouseButtons.Left, 1, 10, 30, 0))
             Dim righe As DataGridView = Casella(form, "DataGridView1")
             Assert.AreEqual("Montatura", righe.Rows(0).Cells(3).Value)
-            cartella = Stampante()
-            Clic(form, "Button7") ' ANTEPRIMA, then its Stampa
-            Assert.AreEqual(1, anteprime.Count)
+            pdf = StampaPdf(Sub() Clic(form, "Button7")) ' ANTEPRIMA, then its Stampa
             If Not remoto Then
                 Clic(form, "Button2") ' Genera Fattura Elettronica (on the Access files only)
                 Assert.AreEqual({"Salvare il documento Fttura Elettronica N°:1, Anno:2025?", "La Fattura è stata Generata in formato Elettronico."}, messaggi.ToArray())
@@ -285,16 +283,16 @@ Public Class Fatture
             End If
             Assert.AreEqual(0, messaggi.Count - If(remoto, 0, 2), String.Join(" / ", messaggi))
         Finally
-            timer.Stop()
             Esci(principale)
         End Try
         Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
-        Assert.GreaterOrEqual(Pdf(cartella, 1), 1, "PDF")
+        Assert.GreaterOrEqual(pdf.Length, 1, "PDF")
     End Sub
 
-    ' Registra Fattura Ricevuta: the second supplier picked, two rows, the supplier's own number and the
-    ' payment given, then EMETTI FATTURA: header, supplier, rows and rates written under register number 1
-    ' of the year, and the next number offered.
+    ' Registra Fattura Ricevuta: the second supplier picked and its data opened (Modifica Dati Fornitore, on
+    ' the supplier picked in the register), two rows, the supplier's own number and the payment given, then
+    ' EMETTI FATTURA: header, supplier, rows and rates written under register number 1 of the year, and
+    ' the next number offered.
     <Test>
     Public Sub InsFatturaRRegistraUnaFatturaConDueRighe()
         RegistraFatturaRicevuta(False)
@@ -312,12 +310,19 @@ Public Class Fatture
             If remoto Then PassaAMySql(principale)
             Scrivi(remoto, DatiSocietari & DueFornitori & Tabelle)
             messaggi.Clear()
+            Premi(principale, "AnagraficaFornitoriToolStripMenuItem")
+            Dim registro As DataGridView = Casella(Modulo(If(remoto, "zAnagraficaFornitori", "AnagraficaFornitori")), "DataGridView1")
+            registro.CurrentCell = registro.Rows.Cast(Of DataGridViewRow).Single(Function(r) r.Cells(1).Value = "Montature Spa").Cells(1)
             Premi(principale, "ToolStripMenuItem12")
             Dim form As Form = Modulo(If(remoto, "zInsFatturaR", "InsFatturaR"))
             Attendi(Function() form.Visible)
             Assert.AreEqual("1", Casella(form, "TextBox1").Text)
             Scegli(form, "ComboBox1", "Montature Spa")
             Assert.AreEqual("02222222222", Casella(form, "TextBox8").Text)
+            Clic(form, "Button3") ' Modifica Dati Fornitore
+            Dim fornitore As Form = Modulo(If(remoto, "zModFornitore", "ModFornitore"))
+            Assert.AreEqual("Montature Spa", Casella(fornitore, "TextBox1").Text)
+            fornitore.Close()
             Riga(form, "2", "Montatura", "50", "22", "0")
             Riga(form, "1", "Astuccio", "10", "22", "0")
             Casella(form, "TextBox24").Text = "F-88"
@@ -339,7 +344,7 @@ Public Class Fatture
     End Sub
 
     ' Modifica Fattura Ricevuta: received invoice 1 of March 2025 picked, a row added, the payment changed,
-    ' the preview looked at, then MODIFICA.
+    ' the other supplier picked and taken Da Anagrafica, the preview looked at, then MODIFICA.
     <Test>
     Public Sub ModFatturaRModificaRigheEPagamento()
         ModificaFatturaRicevuta(False)
@@ -370,6 +375,8 @@ Public Class Fatture
             Assert.AreEqual("Lenti Srl", Casella(form, "TextBox20").Text)
             Riga(form, "1", "Astuccio", "10", "22", "0")
             Scegli(form, "ComboBox4", "Bonifico")
+            Scegli(form, "ComboBox8", "Montature Spa")
+            CType(Casella(form, "CheckBox2"), CheckBox).Checked = True ' Da Anagrafica
             Clic(form, "Button7") ' ANTEPRIMA
             Clic(form, "Button6") ' MODIFICA
             Assert.Contains("Fattura modificata", messaggi)
@@ -381,10 +388,11 @@ Public Class Fatture
         Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
         Assert.AreEqual("1|10|3|2025|Bonifico", Leggi(remoto, "SELECT Numero,Giorno,Mese,Anno,Pagamento FROM FattureR"))
         Assert.AreEqual("Lenti|5|40" & vbLf & "Astuccio|1|10", Leggi(remoto, "SELECT Descrizione,Quantità,PrezzoUni FROM ContenutoFatturaR ORDER BY ID"))
+        Assert.AreEqual("Montature Spa|02222222222", Leggi(remoto, "SELECT RagSociale,Piva FROM ClienteFatturaR"))
     End Sub
 
     ' Cancella Fattura Ricevuta: received invoice 1 of March 2025 picked, its supplier and rows shown, then
-    ' ELIMINA, answered Yes: the invoice and its rows are gone.
+    ' ELIMINA, answered Yes: the invoice is gone from every table its registration writes.
     <Test>
     Public Sub DelFatturaREliminaLaFattura()
         CancellaFatturaRicevuta(False)
@@ -417,7 +425,7 @@ Public Class Fatture
             Esci(principale)
         End Try
         Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
-        For Each tabella As String In {"FattureR", "ContenutoFatturaR"}
+        For Each tabella As String In {"FattureR", "ContenutoFatturaR", "ClienteFatturaR", "IntestazioneFatturaR", "IvaFattureR"}
             Assert.AreEqual("0", Leggi(remoto, "SELECT count(*) FROM " & tabella), tabella)
         Next
     End Sub
@@ -435,11 +443,9 @@ Public Class Fatture
     End Sub
 
     Private Sub ListaFattureRicevute(ByVal remoto As Boolean)
-        Dim cartella As String = ""
+        Dim pdf As String() = {}
         Dim messaggi As New List(Of String)
         Dim principale As Standard.Principale = Accedi(messaggi)
-        Dim anteprime As New List(Of String)
-        Dim timer As Timer = ChiudiAnteprime(anteprime, True)
         Try
             If remoto Then PassaAMySql(principale)
             Scrivi(remoto, DatiSocietari & DueFornitori & Tabelle & UnaFatturaRicevuta)
@@ -453,16 +459,13 @@ Public Class Fatture
             lista.CurrentCell = lista.Rows(0).Cells(0)
             Invoca(lista, "OnMouseClick", New MouseEventArgs(MouseButtons.Left, 1, 10, 30, 0))
             Assert.AreEqual("Lenti", CType(Casella(form, "DataGridView1"), DataGridView).Rows(0).Cells(3).Value)
-            cartella = Stampante()
-            Clic(form, "Button7") ' ANTEPRIMA, then its Stampa
-            Assert.AreEqual(1, anteprime.Count)
+            pdf = StampaPdf(Sub() Clic(form, "Button7")) ' ANTEPRIMA, then its Stampa
             Assert.AreEqual(0, messaggi.Count, String.Join(" / ", messaggi))
         Finally
-            timer.Stop()
             Esci(principale)
         End Try
         Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
-        Assert.GreaterOrEqual(Pdf(cartella, 1), 1, "PDF")
+        Assert.GreaterOrEqual(pdf.Length, 1, "PDF")
     End Sub
 
     ' Emetti Ricevuta Fiscale: a client picked, a row added with Ricava IVA and one tagged with the Sistema TS
@@ -478,7 +481,7 @@ Public Class Fatture
     End Sub
 
     Private Sub EmettiRicevuta(ByVal remoto As Boolean)
-        Dim cartella As String = ""
+        Dim pdf As String() = {}
         Dim messaggi As New List(Of String)
         Dim principale As Standard.Principale = Accedi(messaggi)
         Dim anteprime As New List(Of String)
@@ -495,8 +498,7 @@ Public Class Fatture
             Riga(form, "2", "Lenti", "50", "4", "0")
             CType(Casella(form, "ComboBox4"), ComboBox).SelectedIndex = 0
             Clic(form, "Button7") ' ANTEPRIMA
-            cartella = Stampante()
-            Clic(form, "Button6") ' EMETTI
+            pdf = StampaPdf(Sub() Clic(form, "Button6"), 2) ' EMETTI
             Assert.Contains("Si desidera stampare 2 copie della Rivevuta Fiscale appena emessa?", messaggi)
             Assert.AreEqual(1, anteprime.Count)
         Finally
@@ -507,11 +509,11 @@ Public Class Fatture
         Assert.AreEqual("1|Contanti", Leggi(remoto, "SELECT Numero,Pagamento FROM RicevuteFiscali"))
         Assert.AreEqual("Verdi|Anna", Leggi(remoto, "SELECT Cognome,Nome FROM ClienteRicevutaFiscale"))
         Assert.AreEqual("Montatura|1|100" & vbLf & "Lenti|2|50", Leggi(remoto, "SELECT Descrizione,Quantità,PrezzoUni FROM ContenutoRicevutaFiscale ORDER BY ID"))
-        Assert.GreaterOrEqual(Pdf(cartella, 2), 2, "PDF")
+        Assert.GreaterOrEqual(pdf.Length, 2, "PDF")
     End Sub
 
-    ' Modifica Ricevuta Fiscale: receipt 1 of March 2025 picked, a row added, the payment changed, the preview
-    ' looked at, then MODIFICA.
+    ' Modifica Ricevuta Fiscale: receipt 1 of March 2025 picked, a row added, the payment changed, its client
+    ' taken Da Anagrafica, the preview looked at, then MODIFICA.
     <Test>
     Public Sub ModRicevutaFiscaleModificaRigheEPagamento()
         ModificaRicevuta(False)
@@ -541,6 +543,7 @@ Public Class Fatture
             Assert.AreEqual("Verdi", Casella(form, "TextBox19").Text)
             Riga(form, "1", "Astuccio", "10", "22", "0")
             Scegli(form, "ComboBox4", "Bonifico")
+            CType(Casella(form, "CheckBox2"), CheckBox).Checked = True ' Da Anagrafica
             Clic(form, "Button7") ' ANTEPRIMA
             Clic(form, "Button6") ' MODIFICA
             Assert.AreEqual(1, anteprime.Count)
@@ -551,10 +554,11 @@ Public Class Fatture
         Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
         Assert.AreEqual("1|10|3|2025|Bonifico", Leggi(remoto, "SELECT Numero,Giorno,Mese,Anno,Pagamento FROM RicevuteFiscali"))
         Assert.AreEqual("Montatura|2|100" & vbLf & "Astuccio|1|10", Leggi(remoto, "SELECT Descrizione,Quantità,PrezzoUni FROM ContenutoRicevutaFiscale ORDER BY ID"))
+        Assert.AreEqual("Verdi|Anna|VRDNNA", Leggi(remoto, "SELECT Cognome,Nome,CF FROM ClienteRicevutaFiscale"))
     End Sub
 
     ' Cancella Ricevuta Fiscale: receipt 1 of March 2025 picked, its client and rows shown, then ELIMINA,
-    ' answered Yes: the receipt and its rows are gone.
+    ' answered Yes: the receipt is gone from every table its emit writes.
     <Test>
     Public Sub DelRicevutaFiscaleEliminaLaRicevuta()
         CancellaRicevuta(False)
@@ -570,7 +574,7 @@ Public Class Fatture
         Dim principale As Standard.Principale = Accedi(messaggi)
         Try
             If remoto Then PassaAMySql(principale)
-            Scrivi(remoto, DatiSocietari & DueClienti & Tabelle & UnaRicevuta)
+            Scrivi(remoto, DatiSocietari & DueClienti & Tabelle & UnaRicevuta & "INSERT INTO Table03RF (Codice,CampoA1,Note1) VALUES ('1','','');")
             messaggi.Clear()
             Premi(principale, "ToolStripMenuItem20")
             Dim form As Form = Modulo(If(remoto, "zDelRicevutaFiscale", "DelRicevutaFiscale"))
@@ -587,7 +591,7 @@ Public Class Fatture
             Esci(principale)
         End Try
         Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
-        For Each tabella As String In {"RicevuteFiscali", "ContenutoRicevutaFiscale"}
+        For Each tabella As String In {"RicevuteFiscali", "ContenutoRicevutaFiscale", "ClienteRicevutaFiscale", "IntestazioneRicevutaFiscale", "IvaRicFisc", "Table01", "Table03RF"}
             Assert.AreEqual("0", Leggi(remoto, "SELECT count(*) FROM " & tabella), tabella)
         Next
     End Sub
@@ -605,11 +609,9 @@ Public Class Fatture
     End Sub
 
     Private Sub ListaRicevute(ByVal remoto As Boolean)
-        Dim cartella As String = ""
+        Dim pdf As String() = {}
         Dim messaggi As New List(Of String)
         Dim principale As Standard.Principale = Accedi(messaggi)
-        Dim anteprime As New List(Of String)
-        Dim timer As Timer = ChiudiAnteprime(anteprime, True)
         Try
             If remoto Then PassaAMySql(principale)
             Scrivi(remoto, DatiSocietari & DueClienti & Tabelle & UnaRicevuta)
@@ -624,16 +626,13 @@ Public Class Fatture
             lista.CurrentCell = lista.Rows(0).Cells(0)
             Invoca(lista, "OnMouseClick", New MouseEventArgs(MouseButtons.Left, 1, 10, 30, 0))
             Assert.AreEqual("Montatura", CType(Casella(form, "DataGridView1"), DataGridView).Rows(0).Cells(3).Value)
-            cartella = Stampante()
-            Clic(form, "Button7") ' ANTEPRIMA, then its Stampa
-            Assert.AreEqual(1, anteprime.Count)
+            pdf = StampaPdf(Sub() Clic(form, "Button7")) ' ANTEPRIMA, then its Stampa
             Assert.AreEqual(0, messaggi.Count, String.Join(" / ", messaggi))
         Finally
-            timer.Stop()
             Esci(principale)
         End Try
         Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
-        Assert.GreaterOrEqual(Pdf(cartella, 1), 1, "PDF")
+        Assert.GreaterOrEqual(pdf.Length, 1, "PDF")
     End Sub
 
     ' Contabilità > Numerazioni/Date: invoice 1 of 10 March 2025 found among the invoices of 2025, its day and
@@ -789,35 +788,13 @@ Public Class Fatture
         Clic(form, "Button5")
     End Sub
 
-    ' The printer stand-in set up to write its PDFs in a fresh folder, which is returned.
-    Private Shared Function Stampante() As String
-        Dim cartella As String = Path.Combine(Application.StartupPath, "Stampe")
-        If Directory.Exists(cartella) Then Directory.Delete(cartella, True)
-        EseguiStub("print", "setup", """" & cartella & """")
-        Return cartella
-    End Function
-
-    ' The number of PDFs in the folder, once quanti have come (or after a minute).
-    Private Shared Function Pdf(ByVal cartella As String, ByVal quanti As Integer) As Integer
-        Dim file As String() = {}
-        For i As Integer = 1 To 300
-            file = Directory.GetFiles(cartella, "*.pdf", SearchOption.AllDirectories)
-            If file.Length >= quanti Then Exit For
-            Threading.Thread.Sleep(200)
-        Next
-        Threading.Thread.Sleep(500)
-        Return file.Count(Function(f) Text.Encoding.ASCII.GetString(IO.File.ReadAllBytes(f), 0, 4) = "%PDF")
-    End Function
-
-    ' A timer that closes each print preview the program shows (its Chiudi button), recording it;
-    ' stampa, it presses the preview's Stampa first.
-    Private Shared Function ChiudiAnteprime(ByVal anteprime As List(Of String), Optional ByVal stampa As Boolean = False) As Timer
+    ' A timer that closes each print preview the program shows (its Chiudi button), recording it.
+    Private Shared Function ChiudiAnteprime(ByVal anteprime As List(Of String)) As Timer
         Dim timer As New Timer With {.Interval = 100}
         AddHandler timer.Tick, Sub()
                                    For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
                                        If f.GetType().Name = "PrintPreviewDialog" AndAlso f.Visible Then
                                            anteprime.Add(f.Text)
-                                           If stampa Then f.Controls.OfType(Of ToolStrip)().Single().Items("Stampa").PerformClick()
                                            f.Controls.OfType(Of ToolStrip)().Single().Items("Chiudi").PerformClick()
                                        End If
                                    Next
