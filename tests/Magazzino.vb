@@ -676,25 +676,4 @@ Public Class Magazzino
         Return pdf
     End Function
 
-    Private Shared Sub MySqlEsegui(ByVal sql As String)
-        Using cn As New MySqlConnection(Server)
-            cn.Open()
-            Call New MySqlCommand(sql, cn).ExecuteNonQuery()
-        End Using
-    End Sub
-
-    ' The rows of a query on MariaDB, a line each, their columns joined by |.
-    Private Shared Function MySqlLeggi(ByVal sql As String) As String
-        Dim righe As New List(Of String)
-        Using cn As New MySqlConnection(Server)
-            cn.Open()
-            Using r As MySqlDataReader = New MySqlCommand(sql, cn).ExecuteReader()
-                While r.Read()
-                    righe.Add(String.Join("|", Enumerable.Range(0, r.FieldCount).Select(Function(c) r(c).ToString())))
-                End While
-            End Using
-        End Using
-        Return String.Join(vbLf, righe)
-    End Function
-
 End Class

@@ -742,18 +742,4 @@ Public Class Marketing
         CollectionAssert.Contains(messaggi, "Inviate Correttamente tutte le 2 e-mail.")
     End Sub
 
-    Private Shared Sub MySqlEsegui(ByVal sql As String)
-        Using cn As New MySqlConnection(Server)
-            cn.Open()
-            Call New MySqlCommand(sql, cn).ExecuteNonQuery()
-        End Using
-    End Sub
-
-    Private Shared Function MySqlLeggi(ByVal sql As String) As String
-        Using cn As New MySqlConnection(Server)
-            cn.Open()
-            Return Convert.ToString(New MySqlCommand(sql, cn).ExecuteScalar())
-        End Using
-    End Function
-
 End Class

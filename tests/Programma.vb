@@ -198,6 +198,30 @@ Friend Module Programma
         Sqlite(nome & ".mdb", ".read '" & Radice("002_Standard", "src", nome & ".sql") & "'")
     End Sub
 
+    ' SQL run on the remote database of the MySQL mode (contabilita on the MariaDB of the tests).
+    Sub MySqlEsegui(ByVal sql As String)
+        Using cn As New MySql.Data.MySqlClient.MySqlConnection(ServerMySql)
+            cn.Open()
+            Call New MySql.Data.MySqlClient.MySqlCommand(sql, cn).ExecuteNonQuery()
+        End Using
+    End Sub
+
+    ' The rows of a query on that database, a line each, their columns joined by |.
+    Function MySqlLeggi(ByVal sql As String) As String
+        Dim righe As New List(Of String)
+        Using cn As New MySql.Data.MySqlClient.MySqlConnection(ServerMySql)
+            cn.Open()
+            Using r As MySql.Data.MySqlClient.MySqlDataReader = New MySql.Data.MySqlClient.MySqlCommand(sql, cn).ExecuteReader()
+                While r.Read()
+                    righe.Add(String.Join("|", Enumerable.Range(0, r.FieldCount).Select(Function(c) r(c).ToString())))
+                End While
+            End Using
+        End Using
+        Return String.Join(vbLf, righe)
+    End Function
+
+    Private Const ServerMySql As String = "Data Source=127.0.0.1;Database=contabilita;User=ottica;Password=ottica;"
+
     ' sqlite3 run on the database db beside the program; its output, trimmed.
     Function Sqlite(ByVal db As String, ByVal comando As String) As String
         Dim info As New ProcessStartInfo("sqlite3", """" & Path.Combine(Application.StartupPath, db) & """ """ & comando & """") With {

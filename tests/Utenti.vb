@@ -518,7 +518,7 @@ Public Class Utenti
     ' The switch to MariaDB (PassaAMySql), the remote database's own rows put in, the messages of the switch dropped.
     Private Shared Sub Remoto(ByVal principale As Form, ByVal messaggi As List(Of String), ByVal sql As String)
         PassaAMySql(principale)
-        Magazzino.MySqlEsegui(sql)
+        MySqlEsegui(sql)
         messaggi.Clear()
     End Sub
 
@@ -529,7 +529,7 @@ Public Class Utenti
 
     ' SQL run on the storage of the test: MariaDB when remota, else Database.mdb.
     Private Shared Sub Esegui(ByVal remota As Boolean, ByVal sql As String)
-        If remota Then Magazzino.MySqlEsegui(sql) Else Sqlite("Database.mdb", sql)
+        If remota Then MySqlEsegui(sql) Else Sqlite("Database.mdb", sql)
     End Sub
 
     ' The rows of a query on the storage of the test: values joined by |, rows by newline.
