@@ -21,12 +21,7 @@ Public Class FatturePA
         Dim visti As String() = Nothing
         Dim dialoghi As Timer = RispondiDialoghi(Nothing)
         Try
-            Casella(principale, "TextBox7").Text = "SI"
-            Premi(principale, "VecchieFtPAV11ToolStripMenuItem")
-            Dim fpa As Form = Modulo("FatturePA")
-            Attendi(Function() fpa.Visible)
-            Componi(fpa)
-            Clicca(fpa, "Button51") ' SALVA DOCUMENTO
+            Dim fpa As Form = ComponiESalva(principale, "FatturePA")
             Clicca(fpa, "Button52") ' GENERA FILE <XML>, in the folder the dialog proposes
             visti = messaggi.ToArray()
         Finally
@@ -58,37 +53,18 @@ Public Class FatturePA
         Dim messaggi As New List(Of String)
         Dim principale As Standard.Principale = Accedi(messaggi)
         FatturaEmessa()
-        ' The file as the signing program leaves it, in a folder of its own.
-        Dim firmato As String = Path.Combine(Application.StartupPath, "Firmate", "IT01234567890_00001.xml.p7m")
-        Directory.CreateDirectory(Path.GetDirectoryName(firmato))
-        File.WriteAllText(firmato, "<FatturaElettronica/>")
+        Dim firmato As String = FileFirmato()
         Dim cartella As String = Path.Combine(Application.StartupPath, "PostaPEC")
-        If Directory.Exists(cartella) Then Directory.Delete(cartella, True)
-        Dim smtp As Process = Process.Start(New ProcessStartInfo("mono", """" & Path.Combine(Application.StartupPath, "Smtp.exe") & """ 2526 """ & cartella & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
-        smtp.StandardOutput.ReadLine() ' listening
+        Dim smtp As Process = AvviaSmtp(cartella)
         Dim dialoghi As Timer = RispondiDialoghi(Function() firmato)
         Try
-            Casella(principale, "TextBox7").Text = "SI"
-            Premi(principale, "VecchieFtPAV11ToolStripMenuItem")
-            Dim fpa As Form = Modulo("FatturePA")
-            Attendi(Function() fpa.Visible)
-            Componi(fpa)
-            Clicca(fpa, "Button51") ' SALVA DOCUMENTO
+            Dim fpa As Form = ComponiESalva(principale, "FatturePA")
             ' The list of the e-invoices: CERCA, the row picked, SET FIRMATA with the signed file.
             Clicca(fpa, "Button59")
             Seleziona(fpa, "DataGridView23", 0)
             Clicca(fpa, "Button62")
             Seleziona(fpa, "DataGridView23", 0)
-            ' The PEC account and server, saved, then the send.
-            Casella(fpa, "TextBox342").Text = "ottica.aurora@pec.example"
-            Casella(fpa, "TextBox343").Text = "segreta"
-            Clicca(fpa, "Button69")
-            Casella(fpa, "TextBox347").Text = "127.0.0.1"
-            Casella(fpa, "TextBox348").Text = "2526"
-            Clicca(fpa, "Button73")
-            messaggi.Clear()
-            Clicca(fpa, "Button53")
-            Assert.AreEqual({"Spedire la Fattura ID:1 N°2 Data:" & Date.Today.ToString("d/M/yyyy") & " All'indirizzo di PEC sdi01@pec.fatturapa.it ?", "PEC Inviata Correttamente."}, messaggi.ToArray())
+            InviaPEC(fpa, messaggi)
         Finally
             dialoghi.Stop()
             smtp.Kill()
@@ -114,20 +90,13 @@ Public Class FatturePA
         Dim messaggi As New List(Of String)
         Dim principale As Standard.Principale = Accedi(messaggi)
         FatturaEmessa()
-        Dim firmato As String = Path.Combine(Application.StartupPath, "Firmate", "IT01234567890_00001.xml.p7m")
-        Directory.CreateDirectory(Path.GetDirectoryName(firmato))
-        File.WriteAllText(firmato, "<FatturaElettronica/>")
+        Dim firmato As String = FileFirmato()
         Dim archivio As String = Path.Combine(Application.StartupPath, "ArchivioFtPA")
         If Directory.Exists(archivio) Then Directory.Delete(archivio, True)
         Dim dialoghi As Timer = RispondiDialoghi(Function() firmato)
         Dim fpa As Form
         Try
-            Casella(principale, "TextBox7").Text = "SI"
-            Premi(principale, "VecchieFtPAV11ToolStripMenuItem")
-            fpa = Modulo("FatturePA")
-            Attendi(Function() fpa.Visible)
-            Componi(fpa)
-            Clicca(fpa, "Button51") ' SALVA DOCUMENTO
+            fpa = ComponiESalva(principale, "FatturePA")
             Clicca(fpa, "Button59") ' CERCA
             Seleziona(fpa, "DataGridView23", 0)
             Clicca(fpa, "Button62") ' SET FIRMATA, with the signed file
@@ -165,20 +134,13 @@ Public Class FatturePA
         Dim messaggi As New List(Of String)
         Dim principale As Standard.Principale = Accedi(messaggi)
         FatturaEmessa()
-        Dim firmato As String = Path.Combine(Application.StartupPath, "Firmate", "IT01234567890_00001.xml.p7m")
-        Directory.CreateDirectory(Path.GetDirectoryName(firmato))
-        File.WriteAllText(firmato, "<FatturaElettronica/>")
+        Dim firmato As String = FileFirmato()
         Dim supporto As String = Path.Combine(Application.StartupPath, "CDROM")
         If Directory.Exists(supporto) Then Directory.Delete(supporto, True)
         Directory.CreateDirectory(supporto)
         Dim dialoghi As Timer = RispondiDialoghi(Function() firmato)
         Try
-            Casella(principale, "TextBox7").Text = "SI"
-            Premi(principale, "VecchieFtPAV11ToolStripMenuItem")
-            Dim fpa As Form = Modulo("FatturePA")
-            Attendi(Function() fpa.Visible)
-            Componi(fpa)
-            Clicca(fpa, "Button51") ' SALVA DOCUMENTO
+            Dim fpa As Form = ComponiESalva(principale, "FatturePA")
             Clicca(fpa, "Button59") ' CERCA
             Seleziona(fpa, "DataGridView23", 0)
             Clicca(fpa, "Button62") ' SET FIRMATA, with the signed file
@@ -214,13 +176,8 @@ Public Class FatturePA
         Try
             PassaAMySql(principale)
             FatturaEmessaSuMariaDB()
-            Casella(principale, "TextBox7").Text = "SI"
             messaggi.Clear()
-            Premi(principale, "VecchieFtPAV11ToolStripMenuItem")
-            Dim fpa As Form = Modulo("zFatturePA")
-            Attendi(Function() fpa.Visible)
-            Componi(fpa)
-            Clicca(fpa, "Button51") ' SALVA DOCUMENTO
+            Dim fpa As Form = ComponiESalva(principale, "zFatturePA")
             Clicca(fpa, "Button52") ' GENERA FILE <XML>
             visti = messaggi.ToArray()
         Finally
@@ -238,6 +195,45 @@ Public Class FatturePA
         For Each atteso As String In {"<IdPaese>IT</IdPaese><IdCodice>01234567890</IdCodice></IdTrasmittente>", "<Denominazione>Comune di Roma</Denominazione>", "<Descrizione>Montatura Aurora</Descrizione>", "<Descrizione>Lenti progressive</Descrizione>", "<ImponibileImporto>400.00</ImponibileImporto>"}
             StringAssert.Contains(atteso, documento.OuterXml)
         Next
+    End Sub
+
+    ' The list of zFatturePA on MariaDB: the saved e-invoice found with CERCA, set GENERATA (its
+    ' XML written into the folder the dialog proposes) and FIRMATA with the signed file, then
+    ' sent by PEC through the SMTP stand-in (127.0.0.1:2526) and marked sent.
+    <Test>
+    Public Sub ZFatturePASegnaEInviaTramitePECLaFatturaFirmataSuMariaDB()
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Dim firmato As String = FileFirmato()
+        Dim generato As String = Path.Combine(Application.StartupPath, "IT_01234567890_00001.xml")
+        File.Delete(generato)
+        Dim cartella As String = Path.Combine(Application.StartupPath, "PostaPEC")
+        Dim smtp As Process = AvviaSmtp(cartella)
+        Dim dialoghi As Timer = RispondiDialoghi(Function() firmato)
+        Try
+            PassaAMySql(principale)
+            FatturaEmessaSuMariaDB()
+            Dim fpa As Form = ComponiESalva(principale, "zFatturePA")
+            Clicca(fpa, "Button59") ' CERCA
+            Seleziona(fpa, "DataGridView23", 0)
+            Clicca(fpa, "Button60") ' SET GENERATA, the XML written now
+            Seleziona(fpa, "DataGridView23", 0)
+            Clicca(fpa, "Button62") ' SET FIRMATA, with the signed file
+            Seleziona(fpa, "DataGridView23", 0)
+            InviaPEC(fpa, messaggi)
+        Finally
+            dialoghi.Stop()
+            smtp.Kill()
+            Esci(principale)
+        End Try
+
+        Assert.AreEqual("SI|SI|SI|IT01234567890_00001.xml.p7m", SuMariaDB("SELECT Generata,Firmata,Spedita,FileFirmato FROM FattureElettroniche"))
+        StringAssert.Contains("<Denominazione>Comune di Roma</Denominazione>", File.ReadAllText(generato))
+        Dim posta As String() = Directory.GetFiles(cartella, "*.eml")
+        Assert.AreEqual(1, posta.Length)
+        Dim testo As String = File.ReadAllText(posta(0))
+        StringAssert.Contains("To: <sdi01@pec.fatturapa.it>", testo)
+        StringAssert.Contains("attachment; filename=""IT01234567890_00001.xml.p7m""", testo)
     End Sub
 
     ' The quick 1.2 e-invoice (Fatturazione Elett. Rapida v1.2): the customer of the issued
@@ -370,6 +366,18 @@ Public Class FatturePA
         Assert.AreEqual({"IT01234567890_00001.xml|2026|12"}, righe)
     End Sub
 
+    ' The composer opened from its menu item behind the "Fatturazione Plus" check (the module
+    ' bought: Principale.TextBox7 = "SI"), the issued invoice composed and saved (SALVA DOCUMENTO).
+    Private Function ComponiESalva(ByVal principale As Form, ByVal nome As String) As Form
+        Casella(principale, "TextBox7").Text = "SI"
+        Premi(principale, "VecchieFtPAV11ToolStripMenuItem")
+        Dim fpa As Form = Modulo(nome)
+        Attendi(Function() fpa.Visible)
+        Componi(fpa)
+        Clicca(fpa, "Button51")
+        Return fpa
+    End Function
+
     ' The issued invoice composed as an e-invoice, as a user copies it into FatturePA: document 1
     ' of this year with one invoice, the transmission and seller data, the customer picked from
     ' the Anagrafica, the general data and the two rows with their VAT summary.
@@ -408,6 +416,36 @@ Public Class FatturePA
             Casella(fpa, "ComboBox29").Text = "I"
             Clicca(fpa, "Button12")
         Next
+    End Sub
+
+    ' The signed e-invoice as the signing program leaves it, in a folder of its own.
+    Private Function FileFirmato() As String
+        Dim firmato As String = Path.Combine(Application.StartupPath, "Firmate", "IT01234567890_00001.xml.p7m")
+        Directory.CreateDirectory(Path.GetDirectoryName(firmato))
+        File.WriteAllText(firmato, "<FatturaElettronica/>")
+        Return firmato
+    End Function
+
+    ' The SMTP stand-in on 127.0.0.1:2526, keeping each mail it gets in cartella (emptied first).
+    Private Function AvviaSmtp(ByVal cartella As String) As Process
+        If Directory.Exists(cartella) Then Directory.Delete(cartella, True)
+        Dim smtp As Process = Process.Start(New ProcessStartInfo("mono", """" & Path.Combine(Application.StartupPath, "Smtp.exe") & """ 2526 """ & cartella & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        smtp.StandardOutput.ReadLine() ' listening
+        Return smtp
+    End Function
+
+    ' The PEC account and server given in the list's tab and saved, then the send of the signed
+    ' e-invoice selected (invoice 1 of the document, number 2), confirmed.
+    Private Sub InviaPEC(ByVal fpa As Form, ByVal messaggi As List(Of String))
+        Casella(fpa, "TextBox342").Text = "ottica.aurora@pec.example"
+        Casella(fpa, "TextBox343").Text = "segreta"
+        Clicca(fpa, "Button69")
+        Casella(fpa, "TextBox347").Text = "127.0.0.1"
+        Casella(fpa, "TextBox348").Text = "2526"
+        Clicca(fpa, "Button73")
+        messaggi.Clear()
+        Clicca(fpa, "Button53")
+        Assert.AreEqual({"Spedire la Fattura ID:1 N°2 Data:" & Date.Today.ToString("d/M/yyyy") & " All'indirizzo di PEC sdi01@pec.fatturapa.it ?", "PEC Inviata Correttamente."}, messaggi.ToArray())
     End Sub
 
     ' The shop's data, a customer, and invoice 1 issued to it with two rows, as InsFattura writes them.

@@ -325,15 +325,23 @@ Partial Public Class FatturePA
     End Sub
 
     ''' <summary>
-    ''' Sends one message with the file at Allegato attached, through System.Web.Mail's CDO
-    ''' configuration fields. On success it returns True; any failure is rethrown to the caller
-    ''' rather than returned as False.
+    ''' Sends one message with the file at Allegato attached, through the SMTP server and port of the
+    ''' PEC settings (TextBox347, TextBox348).
     ''' </summary>
     Public Function SendEmailPEC(ByVal Username As String, ByVal Password As String, ByVal MailTo As String, ByVal MailSubject As String, ByVal MailBody As String, ByVal MailFormat As MailFormat, ByVal Allegato As String) As Boolean
+        Return InviaPEC(TextBox347.Text, TextBox348.Text, Username, Password, MailTo, MailSubject, MailBody, Allegato)
+    End Function
+
+    ''' <summary>
+    ''' Sends one message with the file at Allegato attached, through System.Web.Mail's CDO
+    ''' configuration fields. On success it returns True; any failure is rethrown to the caller
+    ''' rather than returned as False. zFatturePA sends its PEC through it as well.
+    ''' </summary>
+    Public Shared Function InviaPEC(ByVal Server As String, ByVal Porta As String, ByVal Username As String, ByVal Password As String, ByVal MailTo As String, ByVal MailSubject As String, ByVal MailBody As String, ByVal Allegato As String) As Boolean
         Try
             Dim objMail As New MailMessage()
-            objMail.Fields.Add("http://schemas.microsoft.com/cdo/configuration/smtpserver", TextBox347.Text)
-            objMail.Fields.Add("http://schemas.microsoft.com/cdo/configuration/smtpserverport", TextBox348.Text)
+            objMail.Fields.Add("http://schemas.microsoft.com/cdo/configuration/smtpserver", Server)
+            objMail.Fields.Add("http://schemas.microsoft.com/cdo/configuration/smtpserverport", Porta)
             ' In CDO, sendusing 2 sends over the network to the SMTP server given above.
             ' smtpauthenticate 1 means basic authentication with the user name and password below.
             objMail.Fields.Add("http://schemas.microsoft.com/cdo/configuration/sendusing", "2")
@@ -357,7 +365,7 @@ Partial Public Class FatturePA
             ' SmtpServer is shared for the whole process, so this host also applies to any later
             ' SmtpMail.Send. The port comes from the smtpserverport field above (Mono takes no
             ' host:port here).
-            SmtpMail.SmtpServer = TextBox347.Text
+            SmtpMail.SmtpServer = Server
             SmtpMail.Send(objMail)
 
             Return True
