@@ -50,7 +50,7 @@ Public Class Documenti
                           Casella(ddt, "TextBox23").Text = "Sostituzione"
                           Clic(ddt, "Button6")
                           Assert.AreEqual({"IL DDT sarà emessa con i dati visualizzati.", "DDT modificato"}, messaggi.ToArray())
-                      End Sub, , DialogResult.No)
+                      End Sub, DialogResult.No)
         Assert.AreEqual("Verdi|Luigi|Milano", Leggi(remota, "SELECT Cognome,Nome,Città FROM ClienteDDT"))
         Assert.AreEqual("Montatura|2" & vbLf & "Astuccio|1" & vbLf & "Lenti|3", Leggi(remota, "SELECT Descrizione,Quantità FROM ContenutoDDT ORDER BY ID"))
         Assert.AreEqual("Sostituzione", Leggi(remota, "SELECT CampoA2 FROM Table02"))
@@ -85,8 +85,7 @@ Public Class Documenti
         ListaDDT(True)
     End Sub
 
-    ' Genera Fattura fills the invoice form; that form's own start is its area's, so only the
-    ' list's lines of Error.log count.
+    ' Genera Fattura copies the note into the invoice form.
     Private Shared Sub ListaDDT(ByVal remota As Boolean)
         Prova(remota, Sub(principale, messaggi)
                           Emesso(principale, messaggi, "DDT", remota)
@@ -100,7 +99,7 @@ Public Class Documenti
                           Dim righe As DataGridView = Casella(fattura, "DataGridView1")
                           Assert.AreEqual("Montatura|Astuccio", String.Join("|", righe.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells(3).Value)))
                           StringAssert.StartsWith("Dati trasportati da DDT a FATTURA.", messaggi.Last())
-                      End Sub, If(remota, "zVisualDDT", "VisualDDT"), DialogResult.No)
+                      End Sub, DialogResult.No)
     End Sub
 
     <Test>
@@ -161,7 +160,7 @@ Public Class Documenti
                           Emesso(principale, messaggi, "Preventivo", remota)
                           Clic(Rivedi(principale, "ToolStripMenuItem43", If(remota, "zModPreventivo", "ModPreventivo"), "Rossi"), "Button6")
                           Assert.AreEqual({"Il preventivo sarà emessa con i dati visualizzati del destinatario.", "Preventivo modificato"}, messaggi.ToArray())
-                      End Sub, , DialogResult.No)
+                      End Sub, DialogResult.No)
         Assert.AreEqual("Neri|Paolo", Leggi(remota, "SELECT Cognome,Nome FROM ClientePreventivo"))
         Assert.AreEqual("Montatura|2" & vbLf & "Astuccio|1" & vbLf & "Lenti|3", Leggi(remota, "SELECT Descrizione,Quantità FROM ContenutoPreventivo ORDER BY ID"))
     End Sub
@@ -201,7 +200,7 @@ Public Class Documenti
                           Premi(principale, "ToolStripMenuItem45")
                           Elenco(Modulo(If(remota, "zVisualPreventivo", "VisualPreventivo")), "Rossi Anna")
                           Assert.IsEmpty(messaggi)
-                      End Sub, , DialogResult.No)
+                      End Sub, DialogResult.No)
     End Sub
 
     <Test>
@@ -245,7 +244,7 @@ Public Class Documenti
                           Assert.IsTrue(CType(Casella(ordine, "CheckBox4"), CheckBox).Checked)
                           Clic(ordine, "Button6")
                           Assert.AreEqual({"L'Ordinazione sarà emessa con i dati visualizzati del destinatario.", "Ordinazione modificata"}, messaggi.ToArray())
-                      End Sub, , DialogResult.No)
+                      End Sub, DialogResult.No)
         Assert.AreEqual("Verdi|Luigi", Leggi(remota, "SELECT Cognome,Nome FROM ClienteOrdinazione"))
         Assert.AreEqual("Montatura|2" & vbLf & "Astuccio|1" & vbLf & "Lenti|3", Leggi(remota, "SELECT Descrizione,Quantità FROM ContenutoOrdinazione ORDER BY ID"))
         Assert.AreEqual("Montatura|2" & vbLf & "Astuccio|1" & vbLf & "Lenti|3", Leggi(remota, "SELECT Descrizione,Qta FROM MerceOrdinata ORDER BY ID"))
@@ -302,7 +301,7 @@ Public Class Documenti
                               Casella(mail, "TextBox6").Text = "Ordine 1"
                               Clic(mail, "Button1")
                               AttendiLavoro(Casella(mail, "BackgroundWorker1"), 300)
-                          End Sub, If(remota, "zVisualOrdinazione", "VisualOrdinazione"), DialogResult.No)
+                          End Sub, DialogResult.No)
         Finally
             smtp.Kill()
         End Try
@@ -350,14 +349,13 @@ Public Class Documenti
                           Clic(merce, "Button1")
                           Assert.AreEqual(ordine & "Montatura|2" & giorni & "NO" & vbLf & ordine & "Astuccio|1" & giorni & "SI", righe())
                           Assert.IsEmpty(messaggi)
-                      End Sub, , DialogResult.No)
+                      End Sub, DialogResult.No)
         Assert.AreEqual("Montatura|NO" & vbLf & "Astuccio|SI", Leggi(remota, "SELECT Descrizione,Consegnata FROM MerceOrdinata ORDER BY ID"))
     End Sub
 
     ' The program started on the storage (Inizia) with its questions answered domanda, lavoro
-    ' done on it, the program closed; no error is logged meanwhile (none of the form solo, where
-    ' it is given).
-    Private Shared Sub Prova(ByVal remota As Boolean, ByVal lavoro As Action(Of Form, List(Of String)), Optional ByVal solo As String = Nothing, Optional ByVal domanda As DialogResult = DialogResult.Yes)
+    ' done on it, the program closed; no error is logged meanwhile.
+    Private Shared Sub Prova(ByVal remota As Boolean, ByVal lavoro As Action(Of Form, List(Of String)), Optional ByVal domanda As DialogResult = DialogResult.Yes)
         Dim messaggi As New List(Of String)
         Dim principale As Form = Inizia(messaggi, remota, domanda)
         Try
@@ -365,8 +363,7 @@ Public Class Documenti
         Finally
             Esci(principale)
         End Try
-        Dim registro As String = Path.Combine(Application.StartupPath, "Error.log")
-        Assert.IsFalse(File.Exists(registro) AndAlso (solo Is Nothing OrElse File.ReadAllText(registro).Contains("in Form " & solo & " ")), "Error.log")
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
     End Sub
 
     ' A document of the kind tipo (DDT, Preventivo, Ordinazione) emitted from its menu item, as
