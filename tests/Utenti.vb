@@ -468,6 +468,91 @@ Public Class Utenti
         Assert.AreEqual(2, CInt(Sqlite("Database.mdb", "SELECT count(*) FROM Operazioni WHERE Testo LIKE 'Selezionato %Sfodno%'")))
     End Sub
 
+    ' Opzioni > Aggiorna Software: the program's internet check fails here (the maker's site can't
+    ' be reached), so the update is refused, as the code refuses it offline.
+    <Test>
+    Public Sub AggiornaSoftwareSenzaInternetRifiuta()
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Accedi(messaggi)
+        Try
+            Premi(principale, "AggiornamentoSoftwareToolStripMenuItem")
+            Assert.AreEqual({"Impossibile Aggiornare il Software!" & vbNewLine & "Nessun Collegamento ad Internet."}, messaggi.ToArray())
+        Finally
+            Esci(principale)
+        End Try
+    End Sub
+
+    ' The clock icon of the menu bar shows the time, second by second, until it is clicked again;
+    ' the sound icon (hidden by its designer) turns the program's sounds off and on.
+    <Test>
+    Public Sub OrologioESuoni()
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Accedi(messaggi)
+        Try
+            Dim orologio As ToolStripMenuItem = Voce(principale, "ClockToolStripMenuItem")
+            orologio.PerformClick()
+            Attendi(Function() Text.RegularExpressions.Regex.IsMatch(If(orologio.Text, ""), "^\d\d : \d\d : \d\d$"))
+            orologio.PerformClick()
+            Assert.AreEqual("", orologio.Text)
+            Dim suoni As String = Casella(principale, "TextBoxAudio").Text
+            Chiama(principale, "AToolStripMenuItem2_Click")
+            Chiama(principale, "AToolStripMenuItem2_Click")
+            Assert.AreEqual(suoni, Casella(principale, "TextBoxAudio").Text)
+            Assert.IsEmpty(messaggi)
+        Finally
+            Esci(principale)
+        End Try
+    End Sub
+
+    ' Info > Attivazione Moduli: the machine's code is shown, the code of the modules given and kept
+    ' in Table19; the module checks judge it (in demo they leave every module as it was). The demo
+    ' check disables the item: the test begins behind it, with the item's handler.
+    <Test>
+    Public Sub AttivazioneModuliSalvaIlCodice()
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Accedi(messaggi)
+        Try
+            Dim account As Boolean = Voce(principale, "ToolStripMenuItem46").Enabled
+            Assert.IsFalse(Voce(principale, "AttivazioneModuliToolStripMenuItem").Enabled)
+            Chiama(principale, "AttivazioneModuliToolStripMenuItem_Click")
+            Dim moduli As Form = Modulo("CodiceModuli")
+            Attendi(Function() moduli.Visible)
+            Assert.AreEqual(Sqlite("Database.mdb", "SELECT CodiceHD FROM DatiHardware"), Casella(moduli, "TextBox2").Text)
+            Casella(moduli, "TextBox1").Text = "A1B2C3D4E5F6G7H8I9L0"
+            CType(Casella(moduli, "Button1"), Button).PerformClick()
+            Assert.AreEqual({"Il codice dei moduli è stato salvato."}, messaggi.ToArray())
+            Assert.AreEqual(account, Voce(principale, "ToolStripMenuItem46").Enabled)
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual("A1B2C3D4E5F6G7H8I9L0", Sqlite("Database.mdb", "SELECT Note1 FROM Table19 WHERE CODICE='JAZZ' AND CampoA5='INNO'"))
+        Assert.AreEqual("Inserito il codice di attivazione dei moduli|Mario", Sqlite("Database.mdb", "SELECT Testo,Utente FROM Operazioni WHERE Testo LIKE '%moduli'"))
+    End Sub
+
+    ' The search field last clicked in Anagrafica Clienti (Principale's CheckBox2, "attiva cambio")
+    ' is the one the register opens with the next time.
+    <Test>
+    Public Sub AnagraficaClientiRiapreConLUltimoCampoDiRicerca()
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Accedi(messaggi)
+        Try
+            Premi(principale, "ClientiToolStripMenuItem1")
+            Dim registro As Form = Modulo("AnagraficaClienti")
+            Attendi(Function() registro.Visible)
+            Dim nome As RadioButton = Casella(registro, "RadioButton3")
+            nome.Checked = True
+            GetType(Control).GetMethod("OnMouseClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(nome, New Object() {New MouseEventArgs(MouseButtons.Left, 1, 2, 2, 0)})
+            registro.Close()
+            Premi(principale, "ClientiToolStripMenuItem1")
+            registro = Modulo("AnagraficaClienti")
+            Attendi(Function() registro.Visible)
+            Assert.IsTrue(CType(Casella(registro, "RadioButton3"), RadioButton).Checked)
+            Assert.IsEmpty(messaggi)
+        Finally
+            Esci(principale)
+        End Try
+    End Sub
+
     ' azione run while a timer confirms (OK) the file and folder dialogs it opens, on what the test
     ' set in them or on the file given, typed in; the questions that follow a dialog are answered dopo.
     Private Shared Sub ConDialoghi(ByVal azione As Action, Optional ByVal dopo As DialogResult = DialogResult.Yes, Optional ByVal file As String = Nothing)

@@ -501,4 +501,30 @@ Partial Public Class Principale
     End Sub
 
 
+    Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click
+        Call Audio("Click")
+        CodiceModuli.MdiParent = Me
+        CodiceModuli.Show()
+    End Sub
+
+    ''' <summary>
+    ''' "attiva cambio": the clients' registers toggle it when their user clicks a search field; the
+    ''' field checked becomes the one the registers open with (RicCliTip).
+    ''' </summary>
+    Private Sub CheckBox2_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBox2.CheckedChanged
+        If ActiveMdiChild Is Nothing Then Exit Sub
+        For Each tipo As String In {"1", "2", "3", "4", "10"}
+            Dim campo As Control() = ActiveMdiChild.Controls.Find("RadioButton" & tipo, True)
+            If campo.Length > 0 AndAlso CType(campo(0), RadioButton).Checked Then RicCliTip.Text = tipo
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' "Attivazione Mod secondari": toggled after a module code is entered, it runs the checks of
+    ''' the secondary modules, as CheckBox1 runs those of the main ones.
+    ''' </summary>
+    Private Sub CheckBox3_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBox3.CheckedChanged
+        controlloMODULI()
+    End Sub
+
 End Class
