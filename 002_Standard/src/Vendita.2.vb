@@ -6,7 +6,7 @@ Partial Public Class Vendita
     Friend WithEvents Button3 As System.Windows.Forms.Button
     Friend WithEvents TextBox2 As System.Windows.Forms.TextBox
 
-    Dim LUNGHEZZA As Integer
+    Dim LUNGHEZZA As Integer = 13
     Dim VenditaOK As Integer
 
     Private Sub calcolagiacenza()
@@ -181,7 +181,7 @@ esci:
         End If
     End Sub
 
-    Private Sub TextBox1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub TextBox1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox1.KeyPress
         ' Only digits, backspace (8) and Enter (13) are accepted from the keyboard. Pasted text is
         ' not filtered by this handler.
         If Not IsNumeric(e.KeyChar) And Not Asc(e.KeyChar) = 8 And Not Asc(e.KeyChar) = 13 Then
@@ -189,7 +189,7 @@ esci:
         End If
     End Sub
 
-    Private Sub TextBox1_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TextBox1_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox1.TextChanged
         ' CheckBox2 can be changed only while the code box is empty.
         If TextBox1.TextLength > 0 Then CheckBox2.Enabled = False Else CheckBox2.Enabled = True
         Dim codbarupc As Integer = 0

@@ -146,7 +146,7 @@ Partial Public Class Vendita
         Label16.Visible = False
 
     End Sub
-    Private Sub TextBox13_TextChanged1(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TextBox13_TextChanged1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox13.TextChanged
         provabottone()
 
         Dim n1 As Object = TextBox13.Text
@@ -169,7 +169,7 @@ Partial Public Class Vendita
         If CheckBox2.Checked = True Then TextBox1.Focus()
     End Sub
 
-    Private Sub DateTimePicker1_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub DateTimePicker1_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles DateTimePicker1.ValueChanged
         Try
 
 
@@ -270,7 +270,7 @@ Partial Public Class Vendita
         End Try
     End Sub
 
-    Private Sub TextBox2_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub TextBox2_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox2.KeyPress
         ' Key code 13 is Enter. The lookup runs only on Enter with a non-empty internal code.
         If Asc(e.KeyChar) = 13 And TextBox2.Text <> "" Then
             riempicampidamerce2()
@@ -285,14 +285,14 @@ Partial Public Class Vendita
 
     End Sub
 
-    Private Sub TextBox2_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TextBox2_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox2.TextChanged
 
     End Sub
 
     ''' <summary>
     ''' Only the code box that matches the selected search mode is editable.
     ''' </summary>
-    Private Sub RadioButton2_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub RadioButton2_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton2.CheckedChanged
         If RadioButton2.Checked = True Then
             TextBox2.Enabled = True
             TextBox1.Enabled = False
@@ -300,7 +300,7 @@ Partial Public Class Vendita
         End If
     End Sub
 
-    Private Sub RadioButton1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub RadioButton1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton1.CheckedChanged
         If RadioButton1.Checked = True Then
             TextBox1.Enabled = True
             TextBox2.Enabled = False
@@ -387,7 +387,7 @@ Partial Public Class Vendita
         End If
     End Sub
 
-    Private Sub ScaricoMerce_Shown(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ScaricoMerce_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
         riempicombomagazzini()
         controllo2_0()
         AssegnaDatiMerce()
@@ -591,7 +591,24 @@ Partial Public Class Vendita
         If objConnection.State = ConnectionState.Open Then objConnection.Close()
     End Sub
 
+    ''' <summary>
+    ''' Dipendenti in ComboBox2 (Cognome Nome); DIPENDENTE(i) è l'ID del dipendente i.
+    ''' </summary>
     Private Sub caricaDIPENDENTI()
+        ComboBox2.Items.Clear()
+        If objConnection.State = ConnectionState.Closed Then objConnection.Open()
+        Dim cmd As New OleDb.OleDbCommand("SELECT count(*) FROM Dipendenti", objConnection)
+        Dim quanti As Integer = CInt(cmd.ExecuteScalar())
+        ReDim DIPENDENTE(quanti)
+        Dim cmd1 As New OleDb.OleDbCommand("SELECT ID,Cognome,Nome FROM Dipendenti ORDER BY Cognome, Nome", objConnection)
+        Dim dr1 As OleDb.OleDbDataReader = cmd1.ExecuteReader
+        For m As Integer = 0 To quanti - 1
+            dr1.Read()
+            ComboBox2.Items.Add(dr1(1) & " " & dr1(2))
+            DIPENDENTE(m) = CInt(dr1(0))
+        Next m
+        dr1.Close()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
     End Sub
 
     ''' <summary>
@@ -609,6 +626,69 @@ Partial Public Class Vendita
         If objConnection.State = ConnectionState.Open Then objConnection.Close()
     End Sub
 
+    ''' <summary>
+    ''' Vende la merce mostrata dal magazzino scelto: il movimento di SCARICO, la vendita in StatCli
+    ''' (che Situazioni Vendite legge e modifica), i punti della tessera fidelity del cliente, la
+    ''' riga della lista di vendita (colonne come SalvaListaVendite le salva), il registro
+    ''' operazioni e, con il modulo ROL, la giacenza in rete. La vendita rapida vende q.tà 1 senza
+    ''' cliente.
+    ''' </summary>
     Private Sub Vendi()
+        On Error GoTo esci
+        If CheckBox2.Checked Then TextBox13.Text = "1"
+        If VenditaOK = 0 Or TextBox17.Text = "" Then Exit Sub
+        Dim Quantita As Double = CDbl(TextBox13.Text)
+        Dim Prezzo As Double = Val(TextBox9.Text.Replace(",", "."))
+        Dim CH As String = If(CheckBox1.Checked, "N", "S")
+        Dim PAG As String = ""
+        If RadioButton3.Checked Then PAG = "Contanti"
+        If RadioButton4.Checked Then PAG = "Assegni"
+        If RadioButton5.Checked Then PAG = "Carta"
+        Dim IDCliente As Integer = 0
+        If CheckBox2.Checked = False And ComboBox3.SelectedIndex >= 0 Then IDCliente = CLIENTE(ComboBox3.SelectedIndex)
+        Dim IDDip As Integer = If(ComboBox2.SelectedIndex >= 0, DIPENDENTE(ComboBox2.SelectedIndex), 0)
+
+        If objConnection.State = ConnectionState.Closed Then objConnection.Open()
+        Dim cmd As New OleDb.OleDbCommand("INSERT INTO Movimenti (Merce,Data,Tipologia,Quantita,Magazzino1,Magazzino2) VALUES (?,?,'SCARICO',?,?,?)", objConnection)
+        For Each valore As Object In New Object() {CInt(TextBox17.Text), DateTimePicker1.Value.Date, Quantita, MAGAZZINO(ComboBox1.SelectedIndex), MAGAZZINO(ComboBox1.SelectedIndex)}
+            cmd.Parameters.AddWithValue("?", valore)
+        Next
+        cmd.ExecuteNonQuery()
+
+        cmd = New OleDb.OleDbCommand("INSERT INTO StatCli (IDCliente,CodBar,Descrizione,Prezzo,Data,Ora,Qta,CH,PAG,IDMerce,NomeCli,IDDipendente,NomeDip,PrezzoIntero,PercentualeSconto) VALUES (?,?,?,?,?,?,?,?,?,?,?,?,?,?,0)", objConnection)
+        For Each valore As Object In New Object() {IDCliente, TextBox1.Text, TextBox3.Text, Prezzo, DateTimePicker1.Value.Date, Now, Quantita, CH, PAG, CInt(TextBox17.Text), If(IDCliente = 0, "", ComboBox3.Text), IDDip, ComboBox2.Text, Prezzo}
+            cmd.Parameters.AddWithValue("?", valore)
+        Next
+        cmd.ExecuteNonQuery()
+
+        ' Punti come li toglie e rimette Situazioni Vendite: 1 ogni 10 euro, la q.tà, gli euro, 1 ogni 50 euro.
+        Dim PuntiA1 As Integer = Prezzo * Quantita / 10
+        Dim PuntiA2 As Integer = Quantita
+        Dim PuntiA3 As Integer = Prezzo * Quantita
+        Dim PuntiA10 As Integer = Prezzo * Quantita / 50
+        If IDCliente <> 0 Then
+            cmd = New OleDb.OleDbCommand("UPDATE TessereFidelity SET PuntiA1=PuntiA1+?,PuntiA2=PuntiA2+?,PuntiA3=PuntiA3+?,PuntiA10=PuntiA10+? WHERE IDCliente=?", objConnection)
+            For Each valore As Object In New Object() {PuntiA1, PuntiA2, PuntiA3, PuntiA10, IDCliente.ToString}
+                cmd.Parameters.AddWithValue("?", valore)
+            Next
+            cmd.ExecuteNonQuery()
+        End If
+
+        cmd = New OleDb.OleDbCommand("INSERT INTO Operazioni (Data,Ora,Testo,Utente) VALUES (?,?,?,?)", objConnection)
+        For Each valore As Object In New Object() {CStr(Now.Date), Now.Hour & ":" & Now.Minute, "Movimento VENDITA merce: " & TextBox1.Text & "  Q.tà " & Quantita & "  Data " & DateTimePicker1.Value.Date & " Magazzino: " & ComboBox1.Text, Principale.TextBox6.Text}
+            cmd.Parameters.AddWithValue("?", valore)
+        Next
+        cmd.ExecuteNonQuery()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
+
+        DataGridView1.Rows.Add(TextBox17.Text, TextBox3.Text, Quantita, Prezzo, TextBox2.Text, CH, TextBox19.Text, PAG, ComboBox4.Text.Trim)
+        If ModuloROL = 1 And IDRete <> "" Then sincronizza()
+        calcolagiacenza()
+        TextBox13.Text = "0"
+esci:
+        If Err.Number <> 0 Then
+            MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbNewLine & "Contattare il Fornitore del Software per segnalare l'errore.")
+            File.AppendAllText(Application.StartupPath & "\Error.log", Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbNewLine)
+        End If
     End Sub
 End Class

@@ -8,12 +8,12 @@ Partial Public Class Vendita
     Friend WithEvents PrintDocument2 As System.Drawing.Printing.PrintDocument
     Friend WithEvents PrintPreviewDialog1 As System.Windows.Forms.PrintPreviewDialog
 
-    Dim objConnection3 As MySqlConnection
+    Dim objConnection3 As New MySqlConnection("Data Source=" & Principale.TextBoxDominioMySql.Text & ";Database=" & Principale.TextBoxDataBaseMySql.Text & ";User=" & Principale.TextBoxUserMySql.Text & ";Password=" & Principale.TextBoxPassMySql.Text & ";Connect Timeout=30;")
     ''' <summary>
     ''' IDRete picks the online table TAB&lt;IDRete&gt;, and NomeLocale limits every read and write
     ''' to this store's rows.
     ''' </summary>
-    Dim IDRete, NomeLocale As String
+    Dim IDRete As String = Principale.TextBoxROL.Text, NomeLocale As String = Principale.TextBoxLocal.Text
     Private Sub movimento2()
         'Trattazione errore
         On Error GoTo 62000
@@ -176,13 +176,13 @@ Partial Public Class Vendita
         End If
 
     End Sub
-    Private Sub ComboBox2_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ComboBox2_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox2.SelectedIndexChanged
         If CheckBox2.Checked Then
             TextBox1.Focus()
         End If
     End Sub
 
-    Private Sub Button15_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button15_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button15.Click
 
         If DataGridView1.Rows.Count = 0 Then
             NumPagine = 1
@@ -208,10 +208,10 @@ Partial Public Class Vendita
         End If
     End Sub
     Private NumeroRighe As Integer
-    Private NumPagParziale As Integer
+    Private NumPagParziale As Integer = 1
     Private STARTC, ENDC, NumPagine, RIGHEfatte As Integer
-    Private SRighe 'di quanti decrementi (righe) in basso alla volta
-    Private Sub PrintDocument2_PrintPage(ByVal sender As System.Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs)
+    Private SRighe = 20 'di quanti decrementi (righe) in basso alla volta
+    Private Sub PrintDocument2_PrintPage(ByVal sender As System.Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument2.PrintPage
 
         Dim NumeroElem, k As Integer
         'Trattazione errore

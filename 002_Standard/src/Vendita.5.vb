@@ -6,6 +6,7 @@ Partial Public Class Vendita
     ''' Anagrafica IDs in ComboBox3 order, looked up by SelectedIndex.
     ''' </summary>
     Dim CLIENTE() As Integer
+    Dim DIPENDENTE() As Integer
     Dim ModuloROL As Integer = 0
     Dim controlloDUE_ZERO As Integer = 0
     Friend WithEvents ComboBox2 As System.Windows.Forms.ComboBox
@@ -221,10 +222,10 @@ ERRH:
             ComboBox3.Enabled = True
         End If
     End Sub
-    Private Sub RadioButton3_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub RadioButton3_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton3.CheckedChanged
         If CheckBox2.Checked = True Then TextBox1.Focus()
     End Sub
-    Private Sub ComboBox3_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ComboBox3_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox3.SelectedIndexChanged
         If CheckBox2.Checked = True Then TextBox1.Focus()
         Call RicercaCodiceFiscale()
     End Sub
@@ -255,19 +256,19 @@ ERRH:
         End If
         If objConnection.State = ConnectionState.Open Then objConnection.Close()
     End Sub
-    Private Sub TextBox10_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TextBox10_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox10.TextChanged
     End Sub
-    Private Sub TextBox9_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TextBox9_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox9.TextChanged
     End Sub
-    Private Sub RadioButton6_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub RadioButton6_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton6.CheckedChanged
         If CheckBox2.Checked = True Then TextBox1.Focus()
     End Sub
-    Private Sub DataGridView1_CellContentClick_1(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
+    Private Sub DataGridView1_CellContentClick_1(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView1.CellContentClick
     End Sub
-    Private Sub DataGridView1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub DataGridView1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DataGridView1.Click
         If CheckBox2.Checked = True Then TextBox1.Focus()
     End Sub
-    Private Sub TextBox14_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TextBox14_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox14.TextChanged
         Dim QDisp, QReq As Object
         QDisp = TextBox13.Text
         QReq = TextBox14.Text
@@ -336,13 +337,13 @@ ERRH:
             objCommand.Parameters.AddWithValue("?", TextBox23.Text)
             objCommand.Parameters.AddWithValue("?", CLIENTE(ComboBox3.SelectedIndex))
             objCommand.Parameters.AddWithValue("?", TextBox20.Text)
-            objCommand.Parameters.AddWithValue("?", ComboBox3.Text)
+            objCommand.Parameters.AddWithValue("?", Convert.ToString(DataGridView1.Item(8, i).Value))
             objCommand.Parameters.AddWithValue("?", TextBox21.Text)
             Dim objDataReader As OleDbDataAdapter = objCommand.ExecuteScalar
         Next
         If objConnection.State = ConnectionState.Open Then objConnection.Close()
     End Sub
-    Private Sub Label18_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Label18_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Label18.Click
 
     End Sub
     Private Sub Button34_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button34.Click

@@ -66,7 +66,7 @@ Partial Public Class Vendita
     Dim MAGAZZINO() As Integer
 #End Region
 
-    Private Sub Vendita_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs)
+    Private Sub Vendita_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
 
         ' An empty grid has nothing to save, so closing skips the save.
         If Me.DataGridView1.Rows.Count > 0 Then
@@ -76,7 +76,7 @@ Partial Public Class Vendita
     End Sub
 
 
-    Private Sub ScaricoMerce_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ScaricoMerce_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         ControllaROL()
 
         ' Only the exact text "Amministratore" shows the administrator fields. Any other value,
@@ -131,6 +131,7 @@ Partial Public Class Vendita
             strSql = "SELECT ID,Nome FROM Magazzino ORDER BY Nome"
             Dim objCommand2 As New OleDbCommand(strSql, objConnection)
             Dim objReader2 As OleDbDataReader = objCommand2.ExecuteReader()
+            ReDim MAGAZZINO(intNumUtenze)
             ' The loop reads exactly the number of rows counted above. Because of ORDER BY Nome,
             ' the indices follow alphabetical order of the names, not ID order.
             For intI = 0 To intNumUtenze - 1
@@ -168,7 +169,7 @@ errorHandler:
         End If
     End Sub
 
-    Private Sub TextBox13_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub TextBox13_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox13.KeyPress
         ' Only digits and backspace (ASCII 8) get through, so minus signs and decimal separators
         ' are rejected as they are typed.
         If Not IsNumeric(e.KeyChar) And Not Asc(e.KeyChar) = 8 Then
@@ -176,7 +177,7 @@ errorHandler:
         End If
     End Sub
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
 
         Vendi()
 

@@ -1,0 +1,101 @@
+Imports System.IO
+Imports MySql.Data.MySqlClient
+Imports NUnit.Framework
+
+' Sales and accounting: the point of sale and the sales situation (Merce), gift cards, the cash book,
+' double entry, the protocol register (Contabilità), the company data and the print options (Opzioni),
+' each job opened from its menu item; the z twins on MariaDB after the switch made through
+' ServerRemoto's own code.
+<TestFixture>
+Public Class Vendite
+
+    Private Const Server As String = "Data Source=127.0.0.1;Database=contabilita;User=ottica;Password=ottica;"
+
+    ' Merce > Vendita: for the second client a frame found by its barcode (two sold) and a lens picked
+    ' from the internal codes (one sold), the receipt number and till given, then Genera Fattura,
+    ' answered Yes: the invoice opens with the two rows, and EMETTI prints it.
+    <Test>
+    Public Sub VenditaVendeDueMerciEGeneraLaFatturaStampata()
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Dim pdf As String() = {}
+        Try
+            Sqlite("Database.mdb", DatiSocietari & DueClienti & DueMerci)
+            Premi(principale, "ToolStripMenuItem22")
+            Dim form As Form = Modulo("Vendita")
+            Attendi(Function() form.Visible)
+            CType(Casella(form, "ComboBox3"), ComboBox).SelectedIndex = 1
+            Casella(form, "TextBox1").Text = "8000000000019"
+            Assert.AreEqual("Montatura|5|Stampa EAN-13", String.Join("|", {"TextBox3", "TextBox14", "Button3"}.Select(Function(n) Casella(form, n).Text)))
+            Casella(form, "TextBox13").Text = "2"
+            Clic(form, "Button1") ' Vendi
+            CType(Casella(form, "ComboBox5"), ComboBox).SelectedItem = "LEN1"
+            Casella(form, "TextBox13").Text = "1"
+            Clic(form, "Button1")
+            Assert.AreEqual(2, CType(Casella(form, "DataGridView1"), DataGridView).RowCount)
+            Casella(form, "TextBox23").Text = "15"
+            Casella(form, "TextBox21").Text = "1"
+            Clic(form, "Button9") ' Genera Fattura
+            Assert.IsTrue(form.IsDisposed, "closed once the invoice is made")
+            Dim fattura As Form = Modulo("InsFattura")
+            Assert.AreEqual(2, CType(Casella(fattura, "DataGridView1"), DataGridView).RowCount)
+            pdf = StampaPdf(Sub() Clic(fattura, "Button6"), 2) ' EMETTI
+            Assert.AreEqual({"Generare una Fattura da questa lista di vendita?", "Fattura emessa", "Si desidera stampare 2 copie della fattura appena emessa?"}, messaggi.Where(Function(m) Not m.StartsWith("La fattura")).ToArray())
+        Finally
+            Esci(principale)
+        End Try
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+        Assert.AreEqual("1|2.0" & vbLf & "2|1.0", Sqlite("Database.mdb", "SELECT Merce,Quantita FROM Movimenti WHERE Tipologia='SCARICO' ORDER BY ID"))
+        Assert.AreEqual("Montatura|2|100.0|Verdi Anna|Contanti|S" & vbLf & "Lente|1|50.0|Verdi Anna|Contanti|S", Sqlite("Database.mdb", "SELECT Descrizione,Qta,Prezzo,NomeCli,PAG,CH FROM StatCli ORDER BY ID"))
+        Assert.AreEqual("Montatura|2|15|2|1" & vbLf & "Lente|1|15|2|1", Sqlite("Database.mdb", "SELECT Descrizione,Qta,NumScontrino,IDCliente,NumeroCassa FROM StoricoListaVendite ORDER BY ID"))
+        Assert.AreEqual("Montatura|2|81.97" & vbLf & "Lente|1|40.98", Sqlite("Database.mdb", "SELECT Descrizione,Quantità,PrezzoUni FROM ContenutoFattura ORDER BY ID")) ' net of the 22% VAT
+        Assert.AreEqual(2, pdf.Length)
+    End Sub
+
+    ' Vendita Rapida: the frame's barcode scanned sells one at once; then, quick sale off, the first
+    ' client picked and Genera Ricevuta Fiscale: the receipt, emitted IMMEDIATA, holds the row.
+    <Test>
+    Public Sub VenditaRapidaEGeneraLaRicevutaFiscale()
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Try
+            Sqlite("Database.mdb", DatiSocietari & DueClienti & DueMerci)
+            Premi(principale, "ToolStripMenuItem22")
+            Dim form As Form = Modulo("Vendita")
+            Attendi(Function() form.Visible)
+            CType(Casella(form, "CheckBox2"), CheckBox).Checked = True
+            Casella(form, "TextBox1").Text = "8000000000019"
+            Assert.AreEqual("1|4", CType(Casella(form, "DataGridView1"), DataGridView).Rows(0).Cells(2).Value & "|" & Casella(form, "TextBox14").Text)
+            CType(Casella(form, "CheckBox2"), CheckBox).Checked = False
+            CType(Casella(form, "ComboBox3"), ComboBox).SelectedIndex = 0
+            Casella(form, "TextBox23").Text = "16"
+            Clic(form, "Button5") ' Genera Ricevuta Fiscale
+            Dim ricevuta As Form = Modulo("InsRicevutaFiscale")
+            Clic(ricevuta, "Button2") ' IMMEDIATA
+            Assert.Contains("Rivevuta Fiscale emessa", messaggi)
+        Finally
+            Esci(principale)
+        End Try
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+        Assert.AreEqual("|1|100.0|Contanti", Sqlite("Database.mdb", "SELECT NomeCli,Qta,Prezzo,PAG FROM StatCli"))
+        Assert.AreEqual("Montatura|1|16|1", Sqlite("Database.mdb", "SELECT Descrizione,Qta,NumScontrino,IDCliente FROM StoricoListaVendite"))
+        Assert.AreEqual("Rossi|Montatura|1", Sqlite("Database.mdb", "SELECT Cognome,Descrizione,Quantità FROM ClienteRicevutaFiscale JOIN ContenutoRicevutaFiscale ON ContenutoRicevutaFiscale.Fattura=ClienteRicevutaFiscale.Fattura"))
+    End Sub
+
+    ' The shop's header (the company data) that the documents ask for.
+    Private Const DatiSocietari As String = "INSERT INTO DatiFatture (ID,Nome,Via,N,CAP,Citta,Stato,Piva,CF,Reg,Logo) VALUES (0,'Ottica Prova','Via Dante','3','20100','Milano','Italia','01234567890','01234567890','','');"
+    Private Const DueClienti As String = "INSERT INTO Anagrafica (RagioneSociale,Cognome,Nome,CodiceFiscale) VALUES ('','Rossi','Mario','RSSMRA'),('','Verdi','Anna','VRDNNA');"
+    ' A frame and a lens, five of each loaded in the shop's warehouse, with their VAT (Materiale), the
+    ' payment and the unit the documents list.
+    Private Const DueMerci As String = "INSERT INTO Magazzino (Nome) VALUES ('Negozio');" &
+        "INSERT INTO Merce (CODBAR,CODINT,Campo1,Campo2,Campo7) VALUES ('8000000000019','MON1','Montatura',40,100),('8000000000026','LEN1','Lente',20,50);" &
+        "INSERT INTO Materiale (Nome,CodInterno,PrezzoV,PrezzoA,Merce,IVAconsigliata) VALUES ('Montatura','MON1',100,40,1,'22'),('Lente','LEN1',50,20,2,'22');" &
+        "INSERT INTO Movimenti (Merce,Data,Tipologia,Quantita,Magazzino1,Magazzino2) VALUES (1,'2025-01-10 00:00:00','CARICO',5,1,1),(2,'2025-01-10 00:00:00','CARICO',5,1,1);" &
+        "INSERT INTO Pagamento (Nome) VALUES ('Contanti');INSERT INTO Misura (Nome) VALUES ('n°');"
+
+    ' A button of the form pressed, as its user presses it.
+    Private Shared Sub Clic(ByVal form As Form, ByVal pulsante As String)
+        CType(Casella(form, pulsante), Button).PerformClick()
+    End Sub
+
+End Class
