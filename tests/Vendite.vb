@@ -82,6 +82,49 @@ Public Class Vendite
         Assert.AreEqual("Rossi|Montatura|1", Sqlite("Database.mdb", "SELECT Cognome,Descrizione,Quantità FROM ClienteRicevutaFiscale JOIN ContenutoRicevutaFiscale ON ContenutoRicevutaFiscale.Fattura=ClienteRicevutaFiscale.Fattura"))
     End Sub
 
+    ' Situazioni Vendite: today's sales of the shop searched (two, with their totals by payment), the
+    ' first picked and changed (one frame instead of two, paid by card) with MODIFICA: the sale, the
+    ' stock and the client's fidelity points follow.
+    <Test>
+    Public Sub SituazioneVenditeCercaEModificaUnaVendita()
+        SituazioneVendite(False)
+    End Sub
+
+    <Test>
+    Public Sub zSituazioneVenditeCercaEModificaUnaVendita()
+        SituazioneVendite(True)
+    End Sub
+
+    Private Sub SituazioneVendite(ByVal remoto As Boolean)
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Try
+            If remoto Then PassaAMySql(principale) : messaggi.Clear()
+            Scrivi(remoto, DueClienti & DueMerci & DueVendite.Replace("@oggi", Date.Today.ToString("yyyy-MM-dd")))
+            Premi(principale, "ToolStripMenuItem23")
+            Dim form As Form = Modulo(If(remoto, "zSituazioneVendite", "SituazioneVendite"))
+            Attendi(Function() form.Visible)
+            Clic(form, "Button4") ' CERCA
+            Dim vendite As DataGridView = Casella(form, "DataGridView1")
+            Assert.AreEqual(2, vendite.RowCount)
+            Assert.AreEqual("250|200|0|50", String.Join("|", {"TextBox1", "TextBox2", "TextBox3", "TextBox4"}.Select(Function(n) Casella(form, n).Text)))
+            vendite.CurrentCell = vendite.Rows(0).Cells(2)
+            vendite.GetType().GetMethod("OnMouseClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(vendite, {New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)})
+            Assert.AreEqual("2|100", Casella(form, "TextBox21").Text & "|" & Casella(form, "TextBox20").Text)
+            Casella(form, "TextBox21").Text = "1"
+            CType(Casella(form, "RadioButton5"), RadioButton).Checked = True
+            Clic(form, "Button14") ' MODIFICA
+            Assert.AreEqual("150|0|0|150", String.Join("|", {"TextBox1", "TextBox2", "TextBox3", "TextBox4"}.Select(Function(n) Casella(form, n).Text)))
+            Assert.AreEqual(0, messaggi.Count, String.Join(" / ", messaggi))
+        Finally
+            Esci(principale)
+        End Try
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+        Assert.AreEqual("1|Carta" & vbLf & "1|Carta", Leggi(remoto, "SELECT Qta,PAG FROM StatCli ORDER BY ID"))
+        Assert.AreEqual("CARICO|1", Leggi(remoto, "SELECT Tipologia,Quantita FROM Movimenti WHERE ID>2").Replace(".0", ""))
+        Assert.AreEqual("10|1|100|2", Leggi(remoto, "SELECT PuntiA1,PuntiA2,PuntiA3,PuntiA10 FROM TessereFidelity"))
+    End Sub
+
     ' The shop's header (the company data) that the documents ask for.
     Private Const DatiSocietari As String = "INSERT INTO DatiFatture (ID,Nome,Via,N,CAP,Citta,Stato,Piva,CF,Reg,Logo) VALUES (0,'Ottica Prova','Via Dante','3','20100','Milano','Italia','01234567890','01234567890','','');"
     Private Const DueClienti As String = "INSERT INTO Anagrafica (RagioneSociale,Cognome,Nome,CodiceFiscale) VALUES ('','Rossi','Mario','RSSMRA'),('','Verdi','Anna','VRDNNA');"
@@ -92,6 +135,40 @@ Public Class Vendite
         "INSERT INTO Materiale (Nome,CodInterno,PrezzoV,PrezzoA,Merce,IVAconsigliata) VALUES ('Montatura','MON1',100,40,1,'22'),('Lente','LEN1',50,20,2,'22');" &
         "INSERT INTO Movimenti (Merce,Data,Tipologia,Quantita,Magazzino1,Magazzino2) VALUES (1,'2025-01-10 00:00:00','CARICO',5,1,1),(2,'2025-01-10 00:00:00','CARICO',5,1,1);" &
         "INSERT INTO Pagamento (Nome) VALUES ('Contanti');INSERT INTO Misura (Nome) VALUES ('n°');"
+
+    ' Two of today's sales to the second client as Vendita makes them: two frames paid cash, a lens by
+    ' card; her fidelity card holds the points of the frames.
+    Private Const DueVendite As String = "INSERT INTO StatCli (IDCliente,CodBar,Descrizione,Prezzo,Data,Ora,Qta,CH,PAG,IDMerce,NomeCli,IDDipendente,NomeDip) VALUES " &
+        "(2,'8000000000019','Montatura',100,'@oggi 00:00:00','10:30:00',2,'S','Contanti',1,'Verdi Anna',0,''),(2,'8000000000026','Lente',50,'@oggi 00:00:00','10:30:00',1,'S','Carta',2,'Verdi Anna',0,'');" &
+        "INSERT INTO TessereFidelity (Codice,IDCliente,PuntiA1,PuntiA2,PuntiA3,PuntiA10) VALUES ('T1','2',20,2,200,4);"
+
+    ' Statements run on the Access file (sqlite3) or, remoto, on MariaDB.
+    Private Shared Sub Scrivi(ByVal remoto As Boolean, ByVal sql As String)
+        If Not remoto Then
+            Sqlite("Database.mdb", sql)
+            Exit Sub
+        End If
+        Using cn As New MySqlConnection(Server)
+            cn.Open()
+            Call New MySqlCommand(sql, cn).ExecuteNonQuery()
+        End Using
+    End Sub
+
+    ' A query's rows as sqlite3 prints them (columns joined by |, rows by a line feed), on the Access
+    ' file or, remoto, on MariaDB.
+    Private Shared Function Leggi(ByVal remoto As Boolean, ByVal sql As String) As String
+        If Not remoto Then Return Sqlite("Database.mdb", sql)
+        Dim righe As New List(Of String)
+        Using cn As New MySqlConnection(Server)
+            cn.Open()
+            Using dr As MySqlDataReader = New MySqlCommand(sql, cn).ExecuteReader()
+                While dr.Read()
+                    righe.Add(String.Join("|", Enumerable.Range(0, dr.FieldCount).Select(Function(i) Convert.ToString(dr(i), Globalization.CultureInfo.InvariantCulture))))
+                End While
+            End Using
+        End Using
+        Return String.Join(vbLf, righe)
+    End Function
 
     ' A button of the form pressed, as its user presses it.
     Private Shared Sub Clic(ByVal form As Form, ByVal pulsante As String)

@@ -351,7 +351,7 @@ Errore:
             Dim Giorno1 As String = DataGridView1(1, DataGridView1.CurrentRow.Index).Value.ToString.Substring(0, 2)
             Dim Mese1 As String = DataGridView1(1, DataGridView1.CurrentRow.Index).Value.ToString.Substring(3, 2)
             Dim Anno1 As String = DataGridView1(1, DataGridView1.CurrentRow.Index).Value.ToString.Substring(6, 4)
-            Oggi = Mese1 & "/" & Giorno1 & "/" & Anno1
+            Oggi = New Date(Anno1, Mese1, Giorno1)
         End If
         Dim differenza As Integer
         differenza = QtaTFpre - Int(TextBox21.Text)

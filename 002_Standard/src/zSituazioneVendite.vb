@@ -116,7 +116,7 @@ Public Class zSituazioneVendite
         TOTAssegni = 0.0
         TOTCarta = 0.0
 
-        vedidaA = Principale.DataMySql(DateTimePicker1.Value, "D")
+        vedidaA = Principale.DataMySql(DateTimePicker1.Value.Date, "D")
         vedidaA2 = Principale.DataMySql(DateTimePicker2.Value, "D")
 
         If objConnection.State = ConnectionState.Closed Then
@@ -463,7 +463,7 @@ Vedi:
             gg = DataGridView1.Item(1, DataGridView1.CurrentRow.Index).Value.ToString.Substring(0, 2)
             mm = DataGridView1.Item(1, DataGridView1.CurrentRow.Index).Value.ToString.Substring(3, 2)
             aa = DataGridView1.Item(1, DataGridView1.CurrentRow.Index).Value.ToString.Substring(6, 4)
-            Data = mm & "/" & gg & "/" & aa
+            Data = New Date(aa, mm, gg)
         End If
 
         'se art variato in cal reale
