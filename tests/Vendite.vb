@@ -125,6 +125,38 @@ Public Class Vendite
         Assert.AreEqual("10|1|100|2", Leggi(remoto, "SELECT PuntiA1,PuntiA2,PuntiA3,PuntiA10 FROM TessereFidelity"))
     End Sub
 
+    ' Ordinazioni > Gift Card: a card of 50 euro emitted to the second client with an expiry date, then
+    ' used by the first client; a second use is refused.
+    <Test>
+    Public Sub GiftCardEmessaEUtilizzata()
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Try
+            Sqlite("Database.mdb", DueClienti)
+            ' The item's module check (ControlloIntegrità "Merce") refuses while the maker's supervisor
+            ' record marks the goods module blocked, as it does here: the form opens as the item opens it.
+            Dim form As Form = Apri("GiftCard")
+            Attendi(Function() form.Visible)
+            Casella(form, "TextBox1").Text = "GC0001"
+            CType(Casella(form, "ComboBox1"), ComboBox).SelectedIndex = 1
+            Casella(form, "TextBox2").Text = "50"
+            CType(Casella(form, "CheckBox1"), CheckBox).Checked = True
+            CType(Casella(form, "DateTimePicker1"), DateTimePicker).Value = New Date(2099, 12, 31)
+            Clic(form, "Button1") ' Emetti
+            Dim carte As DataGridView = Casella(form, "DataGridView1")
+            Assert.AreEqual("GC0001|Verdi Anna|50,00|31/12/2099", String.Join("|", {1, 2, 3, 5}.Select(Function(c) carte.Rows(0).Cells(c).Value)))
+            CType(Casella(form, "ComboBox2"), ComboBox).SelectedIndex = 0
+            carte.CurrentCell = carte.Rows(0).Cells(1)
+            Clic(form, "Button2") ' Utilizza
+            Clic(form, "Button2")
+            Assert.AreEqual({"Gift Card emessa", "Gift Card utilizzata", "La Gift Card è già stata utilizzata."}, messaggi.ToArray())
+        Finally
+            Esci(principale)
+        End Try
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+        Assert.AreEqual("GC0001|2|50.0|1|2099-12-31 00:00:00|1|1|Rossi Mario", Sqlite("Database.mdb", "SELECT CODBAR,RiferimentoAnagrafica,Importo,ScadenzaSN,DataScadenza,Utilizzata,UtilizzataDA,NomeUtilizzatore FROM GiftCard"))
+    End Sub
+
     ' The shop's header (the company data) that the documents ask for.
     Private Const DatiSocietari As String = "INSERT INTO DatiFatture (ID,Nome,Via,N,CAP,Citta,Stato,Piva,CF,Reg,Logo) VALUES (0,'Ottica Prova','Via Dante','3','20100','Milano','Italia','01234567890','01234567890','','');"
     Private Const DueClienti As String = "INSERT INTO Anagrafica (RagioneSociale,Cognome,Nome,CodiceFiscale) VALUES ('','Rossi','Mario','RSSMRA'),('','Verdi','Anna','VRDNNA');"
