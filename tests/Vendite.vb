@@ -157,6 +157,53 @@ Public Class Vendite
         Assert.AreEqual("GC0001|2|50.0|1|2099-12-31 00:00:00|1|1|Rossi Mario", Sqlite("Database.mdb", "SELECT CODBAR,RiferimentoAnagrafica,Importo,ScadenzaSN,DataScadenza,Utilizzata,UtilizzataDA,NomeUtilizzatore FROM GiftCard"))
     End Sub
 
+    ' Prima Nota Libera: an income of 122 and an expense of 50 entered, the expense picked and changed
+    ' to 60, the month's rows searched and printed.
+    <Test>
+    Public Sub PrimaNotaInserisceModificaCercaEStampa()
+        PrimaNota(False)
+    End Sub
+
+    <Test>
+    Public Sub zPrimaNotaInserisceModificaCercaEStampa()
+        PrimaNota(True)
+    End Sub
+
+    Private Sub PrimaNota(ByVal remoto As Boolean)
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Dim pdf As String() = {}
+        Try
+            If remoto Then PassaAMySql(principale) : messaggi.Clear()
+            Premi(principale, "ToolStripMenuItem35")
+            Dim form As Form = Modulo(If(remoto, "zPrimaNota", "PrimaNota"))
+            Attendi(Function() form.Visible)
+            For Each riga As String() In {New String() {"Vendita occhiali", "0", "122,00"}, New String() {"Affitto", "1", "50,00"}}
+                If remoto Then Casella(form, "TextBox2").Text = Date.Today.ToShortDateString
+                Casella(form, "TextBox3").Text = riga(0)
+                CType(Casella(form, "ComboBox1"), ComboBox).SelectedIndex = CInt(riga(1))
+                Casella(form, "TextBox5").Text = riga(2)
+                Clic(form, "Button1") ' Inserisci
+            Next
+            Dim righe As DataGridView = Casella(form, "DataGridView1")
+            righe.CurrentCell = righe.Rows(1).Cells(2)
+            righe.GetType().GetMethod("OnMouseClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(righe, {New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)})
+            Assert.AreEqual("Affitto", Casella(form, "TextBox3").Text)
+            Casella(form, "TextBox5").Text = "60,00"
+            Clic(form, "Button2") ' Modifica
+            Clic(form, "Button4") ' Cerca
+            Assert.AreEqual("Vendita occhiali|122,00|Affitto|60,00", String.Join("|", {righe(2, 0).Value, righe(4, 0).Value, righe(2, 1).Value, righe(4, 1).Value}))
+            Assert.AreEqual(62.0, CDbl(Casella(form, "TextBox1").Text))
+            pdf = StampaPdf(Sub() Clic(form, "Button7")) ' Stampa
+            Assert.AreEqual({"Riga inserita.", "Riga inserita.", "Riga modificata."}, messaggi.ToArray())
+        Finally
+            Esci(principale)
+        End Try
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+        Assert.AreEqual("Vendita occhiali|Entrata|122" & vbLf & "Affitto|Uscita|60", Leggi(remoto, "SELECT Note1,CampoA2,CampoV1 FROM Table07 ORDER BY ID").Replace(",00", "").Replace(".0", ""))
+        Assert.AreEqual(1, pdf.Length)
+    End Sub
+
     ' The shop's header (the company data) that the documents ask for.
     Private Const DatiSocietari As String = "INSERT INTO DatiFatture (ID,Nome,Via,N,CAP,Citta,Stato,Piva,CF,Reg,Logo) VALUES (0,'Ottica Prova','Via Dante','3','20100','Milano','Italia','01234567890','01234567890','','');"
     Private Const DueClienti As String = "INSERT INTO Anagrafica (RagioneSociale,Cognome,Nome,CodiceFiscale) VALUES ('','Rossi','Mario','RSSMRA'),('','Verdi','Anna','VRDNNA');"
