@@ -204,6 +204,74 @@ Public Class Vendite
         Assert.AreEqual(1, pdf.Length)
     End Sub
 
+    ' Prima Nota > Partita Doppia: opened on an invoice (its line and client account posted at the
+    ' opening) and two movements entered by hand; a grouping and a sub-grouping added, two accounts
+    ' added (the second in both, as the lists keep the first one's grouping) and the second's IBAN
+    ' changed; a hand-made movement changed and another deleted, while the invoice's is refused; the
+    ' invoices' VAT summed.
+    <Test>
+    Public Sub PartitaDoppiaContiRaggruppamentiEMovimenti()
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Try
+            Sqlite("Database.mdb", "INSERT INTO Pagamento (Nome) VALUES ('Contanti'),('Bonifico');" & UnaFattura &
+                   "INSERT INTO PartitaDoppia (IDContoPD,Descrizione,Movimento,Modalita,Imponibile,IVA,DataReg,Provenienza,IDProvenienza,Nota) VALUES " &
+                   "(1,'Affitto','Dare','Contanti',500,22,'2025-03-01 00:00:00','Extra',0,'Marzo'),(1,'Spese','Dare','Contanti',20,22,'2025-03-02 00:00:00','Extra',0,'');")
+            Premi(principale, "ToolStripMenuItem36")
+            Dim form As Form = Modulo("PartitaDoppia")
+            Attendi(Function() form.Visible)
+            Dim movimenti As DataGridView = Casella(form, "DataGridView5")
+            Assert.AreEqual("Affitto|Spese|Montatura", String.Join("|", movimenti.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells(3).Value)))
+            Assert.AreEqual("44", Casella(form, "TextBox37").Text) ' the invoice's VAT: 22% of 200
+            Dim schede As TabControl = Casella(form, "TabControl1")
+            schede.SelectedIndex = 2 ' Raggruppamenti
+            Casella(form, "TextBox11").Text = "Clienti"
+            Clic(form, "Button5") ' Inserisci raggruppamento
+            Casella(form, "TextBox16").Text = "Milano"
+            Clic(form, "Button8") ' Inserisci sotto raggruppamento
+            schede.SelectedIndex = 1 ' Conti
+            For Each conto As String() In {New String() {"Cassa negozio", "", "Cassa", "ComboBox6"}, New String() {"Banca Intesa", "IT00A0000000000000000000001", "Banca", "ComboBox7"}}
+                Casella(form, "TextBox5").Text = conto(0)
+                Casella(form, "TextBox8").Text = conto(1)
+                CType(Casella(form, "ComboBox1"), ComboBox).SelectedItem = conto(2)
+                CType(Casella(form, conto(3)), ComboBox).SelectedIndex = 1
+                Clic(form, "Button2") ' Inserisci conto
+            Next
+            Dim conti As DataGridView = Casella(form, "DataGridView1")
+            conti.CurrentCell = conti.Rows(2).Cells(1)
+            Invoca(conti, "OnCellClick", New DataGridViewCellEventArgs(1, 2))
+            Clic(form, "Button1") ' Modifica il conto scelto
+            Casella(form, "TextBox8").Text = "IT00A0000000000000000000002"
+            Clic(form, "Button3") ' Modifica conto
+            schede.SelectedIndex = 0 ' Movimenti
+            For Each riga As Integer In {0, 2, 1}
+                movimenti.CurrentCell = movimenti.Rows(riga).Cells(1)
+                Invoca(movimenti, "OnCellClick", New DataGridViewCellEventArgs(1, riga))
+                If riga = 1 Then
+                    Clic(form, "Button13") ' Elimina movimento
+                Else
+                    Clic(form, "Button14") ' Modifica movimento
+                End If
+                If riga = 0 Then
+                    Casella(form, "TextBox24").Text = "600"
+                    Clic(form, "Button15") ' Salva modifica
+                End If
+            Next
+            Assert.AreEqual({"Inserire il Raggruppamento Clienti come Nuovo Raggruppamento?", "Raggruppamento Inserito.",
+                             "Inserire il Sotto Raggruppamento Milano come Nuovo Sotto Raggruppamento?", "Sotto Raggruppamento Inserito.",
+                             "Inserire il conto Cassa negozio come Nuovo Conto?", "Conto Inserito.", "Inserire il conto Banca Intesa come Nuovo Conto?", "Conto Inserito.",
+                             "Modificare il conto Banca Intesa?", "Conto Modificato.", "Movimento Modificato.", "Impossibile Modificare il movimento perchè inserito da Fatture Emesse",
+                             "Cancellare definitivamente il movimento ID=2?", "Movimento Eliminato!"}, messaggi.ToArray())
+            Assert.AreEqual(2, movimenti.RowCount)
+        Finally
+            Esci(principale)
+        End Try
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+        Assert.AreEqual("Verdi Anna|||Cliente|0|0" & vbLf & "Cassa negozio|||Cassa|1|0" & vbLf & "Banca Intesa||IT00A0000000000000000000002|Banca|1|1", Sqlite("Database.mdb", "SELECT Descrizione,Piva,IBAN,TIPOLOGIA,IDRag,IDSRag FROM ContiPD ORDER BY ID"))
+        Assert.AreEqual("Clienti|Milano", Sqlite("Database.mdb", "SELECT RagContiPD.Descrizione,SottoRagContiPD.Descrizione FROM RagContiPD,SottoRagContiPD"))
+        Assert.AreEqual("Affitto|600.0" & vbLf & "Montatura|200.0", Sqlite("Database.mdb", "SELECT Descrizione,Imponibile FROM PartitaDoppia ORDER BY DataReg,ID"))
+    End Sub
+
     ' The shop's header (the company data) that the documents ask for.
     Private Const DatiSocietari As String = "INSERT INTO DatiFatture (ID,Nome,Via,N,CAP,Citta,Stato,Piva,CF,Reg,Logo) VALUES (0,'Ottica Prova','Via Dante','3','20100','Milano','Italia','01234567890','01234567890','','');"
     Private Const DueClienti As String = "INSERT INTO Anagrafica (RagioneSociale,Cognome,Nome,CodiceFiscale) VALUES ('','Rossi','Mario','RSSMRA'),('','Verdi','Anna','VRDNNA');"
@@ -248,6 +316,16 @@ Public Class Vendite
         End Using
         Return String.Join(vbLf, righe)
     End Function
+
+    ' Invoice 1 of 10 March 2025 to the second client, not yet paid: two frames at 100, 22% VAT.
+    Private Const UnaFattura As String = "INSERT INTO Fatture (Numero,Giorno,Mese,Anno,Pagamento,Numerazione,Pagata) VALUES (1,10,3,2025,'Contanti',' ','NO');" &
+        "INSERT INTO ClienteFattura (Fattura,RagSociale,Cognome,Nome,Piva,CF) VALUES (1,'','Verdi','Anna','','VRDNNA');" &
+        "INSERT INTO ContenutoFattura (Fattura,Descrizione,Un,Quantità,PrezzoUni,AliquotaIVA,Sconto,Prez3) VALUES (1,'Montatura','pz',2,100,0.22,0,100);"
+
+    ' A protected member of a control (OnCellClick ...) called as the screen calls it.
+    Private Shared Sub Invoca(ByVal controllo As Object, ByVal metodo As String, ByVal argomento As Object)
+        controllo.GetType().GetMethod(metodo, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(controllo, New Object() {argomento})
+    End Sub
 
     ' A button of the form pressed, as its user presses it.
     Private Shared Sub Clic(ByVal form As Form, ByVal pulsante As String)

@@ -4,11 +4,11 @@ Imports System.Data.OleDb
 Partial Public Class PartitaDoppia
     Inherits System.Windows.Forms.Form
 
-    Private Sub TabPage1_Click(sender As Object, e As EventArgs)
+    Private Sub TabPage1_Click(sender As Object, e As EventArgs) Handles TabPage1.Click
 
     End Sub
 
-    Private Sub DataGridView1_CellClick(sender As Object, e As DataGridViewCellEventArgs)
+    Private Sub DataGridView1_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles DataGridView1.CellClick
         ' Highlights the clicked row first, then copies its ID and description into the selection
         ' boxes.
         EvidenziaLineaConto()
@@ -34,11 +34,11 @@ Partial Public Class PartitaDoppia
         TextBox2.Text = DataGridView1.Item(0, DataGridView1.CurrentRow.Index).Value
     End Sub
 
-    Private Sub DataGridView1_CellContentClick(sender As Object, e As DataGridViewCellEventArgs)
+    Private Sub DataGridView1_CellContentClick(sender As Object, e As DataGridViewCellEventArgs) Handles DataGridView1.CellContentClick
 
     End Sub
 
-    Private Sub Button1_Click(sender As Object, e As EventArgs)
+    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
 
         TextBox4.Text = TextBox2.Text
         TextBox9.Text = TextBox1.Text
@@ -52,7 +52,7 @@ Partial Public Class PartitaDoppia
         ComboBox9.SelectedItem = DataGridView1.Item(7, DataGridView1.CurrentRow.Index).Value
     End Sub
 
-    Private Sub Button3_Click(sender As Object, e As EventArgs)
+    Private Sub Button3_Click(sender As Object, e As EventArgs) Handles Button3.Click
         ' TextBox4 gets the account ID only through Button1, copied from the selected row. Empty
         ' means no account was loaded for editing.
         If TextBox4.Text = "" Then
@@ -71,13 +71,22 @@ Partial Public Class PartitaDoppia
     End Sub
 
 
-    Private Sub ComboBox1_KeyPress(sender As Object, e As KeyPressEventArgs)
+    Private Sub ComboBox1_KeyPress(sender As Object, e As KeyPressEventArgs) Handles ComboBox1.KeyPress
         ' Swallows typed characters so only entries from the list can be chosen.
         e.Handled = True
     End Sub
 
-    Private Sub ComboBox1_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub ComboBox1_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboBox1.SelectedIndexChanged
 
+    End Sub
+
+    ''' <summary>
+    ''' All'apertura la situazione contabile è ricostruita dai documenti, poi sono caricati i conti,
+    ''' i movimenti e i riepiloghi IVA.
+    ''' </summary>
+    Private Sub PartitaDoppia_Load(sender As Object, e As EventArgs) Handles Me.Load
+        AggiornaSituazionecontabile()
+        RiempiTutto()
     End Sub
 
     Private Sub PartitaDoppia_Shown(sender As Object, e As EventArgs) Handles Me.Shown
@@ -272,7 +281,7 @@ Partial Public Class PartitaDoppia
         ComboBox10.SelectedIndex = 0
     End Sub
 
-    Private Sub Button2_Click(sender As Object, e As EventArgs)
+    Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click
         Dim a As Integer
         a = MsgBox("Inserire il conto " & TextBox5.Text & " come Nuovo Conto?", vbYesNo)
         If a = vbYes Then
@@ -431,6 +440,8 @@ Partial Public Class PartitaDoppia
                 DataGridView1(3, i).Value = objDr.Item(3).ToString
                 DataGridView1(4, i).Value = objDr.Item(4).ToString
                 DataGridView1(5, i).Value = objDr.Item(5).ToString
+                DataGridView1(6, i).Value = objDr.Item(6)
+                DataGridView1(7, i).Value = objDr.Item(7)
 
                 DataGridView4.Rows.Add(1)
 
@@ -509,52 +520,52 @@ Partial Public Class PartitaDoppia
     End Sub
 
 
-    Private Sub TabPage3_RegionChanged(sender As Object, e As EventArgs)
+    Private Sub TabPage3_RegionChanged(sender As Object, e As EventArgs) Handles TabPage3.RegionChanged
         RiempiElencoConti()
     End Sub
 
-    Private Sub Button6_Click(sender As Object, e As EventArgs)
+    Private Sub Button6_Click(sender As Object, e As EventArgs) Handles Button6.Click
         ' TextBox13 holds the group ID and TextBox14 its description. They are cleared whenever
         ' the group grid is reloaded.
         TextBox11.Text = TextBox14.Text
         TextBox12.Text = TextBox13.Text
     End Sub
 
-    Private Sub Button9_Click(sender As Object, e As EventArgs)
+    Private Sub Button9_Click(sender As Object, e As EventArgs) Handles Button9.Click
         TextBox16.Text = TextBox19.Text
         TextBox17.Text = TextBox18.Text
     End Sub
 
-    Private Sub ComboBox6_KeyPress(sender As Object, e As KeyPressEventArgs)
+    Private Sub ComboBox6_KeyPress(sender As Object, e As KeyPressEventArgs) Handles ComboBox6.KeyPress
         e.Handled = True
     End Sub
 
-    Private Sub ComboBox6_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub ComboBox6_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboBox6.SelectedIndexChanged
         ' Keeps the ID combo on the same index as the description combo. This only holds while
         ' RiempiComboRag fills both lists in parallel.
         ComboBox8.SelectedIndex = ComboBox6.SelectedIndex
     End Sub
 
-    Private Sub ComboBox7_KeyPress(sender As Object, e As KeyPressEventArgs)
+    Private Sub ComboBox7_KeyPress(sender As Object, e As KeyPressEventArgs) Handles ComboBox7.KeyPress
         e.Handled = True
     End Sub
 
-    Private Sub ComboBox7_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub ComboBox7_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboBox7.SelectedIndexChanged
         ComboBox9.SelectedIndex = ComboBox7.SelectedIndex
     End Sub
 
-    Private Sub TextBox11_TextChanged(sender As Object, e As EventArgs)
+    Private Sub TextBox11_TextChanged(sender As Object, e As EventArgs) Handles TextBox11.TextChanged
         ' TextBox10 is what InserisciRag and ModificaRag write, so it follows every change to
         ' TextBox11.
         TextBox10.Text = TextBox11.Text
     End Sub
 
-    Private Sub TextBox16_TextChanged(sender As Object, e As EventArgs)
+    Private Sub TextBox16_TextChanged(sender As Object, e As EventArgs) Handles TextBox16.TextChanged
         ' TextBox15 is what InserisciSottoRag writes, so it follows every change to TextBox16.
         TextBox15.Text = TextBox16.Text
     End Sub
 
-    Private Sub Button5_Click(sender As Object, e As EventArgs)
+    Private Sub Button5_Click(sender As Object, e As EventArgs) Handles Button5.Click
         Dim a As Integer
         a = MsgBox("Inserire il Raggruppamento " & TextBox10.Text & " come Nuovo Raggruppamento?", vbYesNo)
         If a = vbYes Then
@@ -645,7 +656,7 @@ Partial Public Class PartitaDoppia
 
     End Sub
 
-    Private Sub Button4_Click(sender As Object, e As EventArgs)
+    Private Sub Button4_Click(sender As Object, e As EventArgs) Handles Button4.Click
         ' TextBox12 receives the group ID only through Button6. Empty means no group was loaded
         ' for editing.
         If TextBox12.Text = "" Then
@@ -689,7 +700,7 @@ Partial Public Class PartitaDoppia
         MsgBox("Raggruppamento Modificato.", vbInformation)
     End Sub
 
-    Private Sub Button8_Click(sender As Object, e As EventArgs)
+    Private Sub Button8_Click(sender As Object, e As EventArgs) Handles Button8.Click
         Dim a As Integer
         a = MsgBox("Inserire il Sotto Raggruppamento " & TextBox15.Text & " come Nuovo Sotto Raggruppamento?", vbYesNo)
         If a = vbYes Then
@@ -778,7 +789,7 @@ Partial Public Class PartitaDoppia
 
     End Sub
 
-    Private Sub Button7_Click(sender As Object, e As EventArgs)
+    Private Sub Button7_Click(sender As Object, e As EventArgs) Handles Button7.Click
         ' TextBox17 receives the subgroup ID only through Button9. Empty means no subgroup was
         ' loaded for editing.
         If TextBox17.Text = "" Then

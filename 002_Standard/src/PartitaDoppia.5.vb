@@ -235,7 +235,7 @@ Partial Public Class PartitaDoppia
         Next
     End Sub
 
-    Private Sub DataGridView4_CellClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
+    Private Sub DataGridView4_CellClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView4.CellClick
         EvidenziaLineaConto2()
         SelezionaLineaConto2()
     End Sub
@@ -257,11 +257,11 @@ Partial Public Class PartitaDoppia
         TextBox21.Text = DataGridView4.Item(1, DataGridView4.CurrentRow.Index).Value
     End Sub
 
-    Private Sub DataGridView4_CellContentClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
+    Private Sub DataGridView4_CellContentClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView4.CellContentClick
 
     End Sub
 
-    Private Sub DataGridView5_CellClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
+    Private Sub DataGridView5_CellClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView5.CellClick
         EvidenziaLineaConto3()
         TextBox36.Text = DataGridView5.Item(0, DataGridView5.CurrentRow.Index).Value
     End Sub
@@ -275,11 +275,11 @@ Partial Public Class PartitaDoppia
         End If
     End Sub
 
-    Private Sub DataGridView5_CellContentClick(sender As System.Object, e As System.Windows.Forms.DataGridViewCellEventArgs)
+    Private Sub DataGridView5_CellContentClick(sender As System.Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView5.CellContentClick
 
     End Sub
 
-    Private Sub Button13_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button13_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button13.Click
         ' RiempiTutto runs even when EliminaMovimento refuses the delete, so the grids are
         ' reloaded in both cases.
         If MsgBox("Cancellare definitivamente il movimento ID=" & DataGridView5.Item(0, DataGridView5.CurrentRow.Index).Value & "?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
@@ -349,7 +349,7 @@ Partial Public Class PartitaDoppia
     ''' RadioButton6 swaps the fixed choices in Panel7 for the free list in ComboBox2. Exactly one
     ''' of the two is visible.
     ''' </summary>
-    Private Sub RadioButton6_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub RadioButton6_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton6.CheckedChanged
         If RadioButton6.Checked = True Then
             Panel7.Visible = False
             ComboBox2.Visible = True
@@ -364,7 +364,7 @@ Partial Public Class PartitaDoppia
     ''' RadioButton9 is disabled. RadioButton11 is re-checked on every change so that no disabled
     ''' button stays selected.
     ''' </summary>
-    Private Sub RadioButton1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub RadioButton1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton1.CheckedChanged
         If RadioButton1.Checked Then
             RadioButton9.Enabled = True
             RadioButton11.Checked = True
@@ -380,7 +380,7 @@ Partial Public Class PartitaDoppia
         End If
     End Sub
 
-    Private Sub Button14_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button14_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button14.Click
         If TextBox36.Text = "" Then
             Exit Sub
         End If
@@ -515,7 +515,7 @@ Partial Public Class PartitaDoppia
 
     End Sub
 
-    Private Sub Button15_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button15_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button15.Click
         ModificaMovimento()
         RiempiTutto()
     End Sub
@@ -561,10 +561,26 @@ Partial Public Class PartitaDoppia
     ''' </summary>
     Private Sub RiempiTutto()
         RiempiElencoConti()
+        RiempiElencoMovimenti()
         RiempiIVAF()
         RiempiIVAR()
         RiempiIVARC()
         RiempiIVAX()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
+    End Sub
+
+    ''' <summary>
+    ''' I movimenti in DataGridView5 (ID in colonna 0, come Button13 e Button14 lo leggono), con la
+    ''' descrizione del loro conto.
+    ''' </summary>
+    Private Sub RiempiElencoMovimenti()
+        DataGridView5.Rows.Clear()
+        If objConnection.State = ConnectionState.Closed Then objConnection.Open()
+        Dim objReader As OleDbDataReader = New OleDbCommand("SELECT PartitaDoppia.ID,DataReg,ContiPD.Descrizione,PartitaDoppia.Descrizione,Movimento,Modalita,Imponibile,IVA,Provenienza,Nota FROM PartitaDoppia LEFT JOIN ContiPD ON ContiPD.ID=PartitaDoppia.IDContoPD ORDER BY DataReg,PartitaDoppia.ID", objConnection).ExecuteReader
+        While objReader.Read()
+            DataGridView5.Rows.Add(objReader(0), CDate(objReader(1)).ToShortDateString, objReader(2).ToString, objReader(3).ToString, objReader(4).ToString, objReader(5).ToString, objReader(6), objReader(7), objReader(8).ToString, objReader(9).ToString)
+        End While
+        objReader.Close()
         If objConnection.State = ConnectionState.Open Then objConnection.Close()
     End Sub
 
