@@ -1,7 +1,6 @@
 Imports System.IO
 Imports System.Text
 Imports System.Threading
-Imports MySql.Data.MySqlClient
 Imports NUnit.Framework
 
 ' The delivery notes (Contabilità > DDT), quotes and orders (Ordinazioni&Preventivi), each job started
@@ -449,20 +448,8 @@ Public Class Documenti
     ' The rows that sql gives on the Access file, or on the remote database where remota, as
     ' sqlite3 prints them (fields joined by |, rows by line feeds).
     Private Shared Function Leggi(ByVal remota As Boolean, ByVal sql As String) As String
-        If Not remota Then Return Sqlite("Database.mdb", sql)
-        Dim righe As New List(Of String)
-        Using cn As New MySqlConnection(Server)
-            cn.Open()
-            Using r As MySqlDataReader = New MySqlCommand(sql, cn).ExecuteReader()
-                While r.Read()
-                    righe.Add(String.Join("|", Enumerable.Range(0, r.FieldCount).Select(Function(i) Convert.ToString(r(i), Globalization.CultureInfo.InvariantCulture))))
-                End While
-            End Using
-        End Using
-        Return String.Join(vbLf, righe)
+        Return If(remota, MySqlLeggi(sql), Sqlite("Database.mdb", sql))
     End Function
-
-    Private Const Server As String = "Data Source=127.0.0.1;Database=contabilita;User=ottica;Password=ottica;"
 
     ' Two suppliers, two clients, a unit, a payment and the shop's header of each document, on the
     ' Access file or on the remote database.
