@@ -162,6 +162,10 @@ Friend Module Programma
         Finally
             Risponditore.Stop()
             AzzeraModulo("Principale")
+            ' The closed forms finalized now, while nothing else draws: libgdiplus frees fonts unsafely
+            ' when its finalizer runs beside the next start's new forms (a double free that aborts Mono).
+            GC.Collect()
+            GC.WaitForPendingFinalizers()
         End Try
     End Sub
 
