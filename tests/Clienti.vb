@@ -8,36 +8,45 @@ Public Class Clienti
 
     <Test>
     Public Sub AnagraficaClientiInserisceCercaModificaApreEdElimina()
+        Registro(False)
+    End Sub
+
+    <Test>
+    Public Sub AnagraficaClientiSuMySqlInserisceModificaApreEdElimina()
+        Registro(True)
+    End Sub
+
+    ' Anagrafiche > Anagrafica Clienti, on the Access file or (remota) on MariaDB with the z forms.
+    Private Shared Sub Registro(ByVal remota As Boolean)
+        Dim z As String = If(remota, "z", "")
         Dim messaggi As New List(Of String)
         Dim principale As Form = Accedi(messaggi)
         Try
-            Premi(principale, "ClientiToolStripMenuItem1")
-            Dim registro As Form = Modulo("AnagraficaClienti")
+            If remota Then PassaAMySql(principale)
+            Programma.Premi(principale, "ClientiToolStripMenuItem1")
+            Dim registro As Form = Modulo(z & "AnagraficaClienti")
             Attendi(Function() registro.Visible)
             ' New client: the register gives way to InsCliente, whose SALVA opens the new client's card.
             Premi(registro, "Button1")
-            Dim nuovo As Form = Modulo("InsCliente")
+            Dim nuovo As Form = Modulo(z & "InsCliente")
             Attendi(Function() nuovo.Visible)
             Scrivi(nuovo, "TextBox2", "Rossi", "TextBox3", "Maria", "TextBox17", "Firenze", "TextBox23", "055123456", "TextBox8", "Prato")
             Premi(nuovo, "Button1")
-            Dim scheda As Form = Modulo("SchedaCliente")
+            Dim scheda As Form = Modulo(z & "SchedaCliente")
             Attendi(Function() scheda.Visible)
             Assert.AreEqual("Rossi|Maria|Firenze|055123456", String.Join("|", {"TextBox1", "TextBox2", "TextBox3", "TextBox5"}.Select(Function(n) Casella(scheda, n).Text)))
             ' SALVA on the card keeps the client and gives the client a fidelity card.
             Premi(scheda, "Button2")
             scheda.Close()
-            registro = Modulo("AnagraficaClienti")
+            registro = Modulo(z & "AnagraficaClienti")
             Attendi(Function() registro.Visible)
-            Sqlite("Database.mdb", "INSERT INTO Anagrafica (RagioneSociale,Cognome,Nome,DataNascita) VALUES ('','Bianchi','Luca','1980-01-01 00:00:00')")
-            CType(Casella(registro, "RadioButton2"), RadioButton).Checked = True ' Cognome
-            Scrivi(registro, "TextBox1", "Ros")
-            Premi(registro, "Button4")
-            Dim griglia As DataGridView = Casella(registro, "DataGridView1")
+            Archivio(remota, "INSERT INTO Anagrafica (RagioneSociale,Cognome,Nome,DataNascita) VALUES ('','Bianchi','Luca','1980-01-01 00:00:00')")
+            Dim griglia As DataGridView = Cerca(registro, "Ros")
             Assert.AreEqual("Rossi Maria 055123456 Firenze", String.Join(" ", {2, 3, 5, 8}.Select(Function(c) griglia.Rows(0).Cells(c).Value)), "one row")
             Assert.AreEqual(1, griglia.RowCount)
             ' Modify: ModCliente on the selected client; its SALVA writes and lists again.
             Premi(registro, "Button2")
-            Dim modifica As Form = Modulo("ModCliente")
+            Dim modifica As Form = Modulo(z & "ModCliente")
             Attendi(Function() modifica.Visible)
             Assert.AreEqual("Maria|Prato", Casella(modifica, "TextBox3").Text & "|" & Casella(modifica, "TextBox8").Text)
             Scrivi(modifica, "TextBox3", "Anna", "TextBox16", "anna@example.org")
@@ -45,24 +54,298 @@ Public Class Clienti
             Assert.AreEqual("Anna", griglia.Rows(0).Cells(3).Value)
             ' Open the card of the selected client, then back to the register.
             Premi(registro, "Button5")
-            scheda = Modulo("SchedaCliente")
+            scheda = Modulo(z & "SchedaCliente")
             Attendi(Function() scheda.Visible)
             Assert.AreEqual("Anna|anna@example.org", Casella(scheda, "TextBox2").Text & "|" & Casella(scheda, "TextBox34").Text)
             scheda.Close()
-            registro = Modulo("AnagraficaClienti")
+            registro = Modulo(z & "AnagraficaClienti")
             Attendi(Function() registro.Visible)
+            Cerca(registro, "Ros")
+            ' The z register's two prints: the privacy form and the instructions for the frame.
+            If remota Then StampaInPDF(Sub()
+                                           Premi(registro, "Button25")
+                                           Premi(registro, "Button8")
+                                       End Sub, 2)
             ' Delete, answered Yes: the client and the client's fidelity card go.
-            CType(Casella(registro, "RadioButton2"), RadioButton).Checked = True
-            Scrivi(registro, "TextBox1", "Ros")
-            Premi(registro, "Button4")
             Premi(registro, "Button3")
         Finally
             Esci(principale)
         End Try
-        Assert.AreEqual("Bianchi", Sqlite("Database.mdb", "SELECT group_concat(Cognome) FROM Anagrafica"))
-        Assert.AreEqual("0", Sqlite("Database.mdb", "SELECT count(*) FROM TessereFidelity"))
-        Assert.AreEqual("Inserito il Cliente:  Rossi Maria|Modificati i dati del Cliente:  Rossi Anna|Eliminato il cliente  (Rossi Anna)",
-                        Sqlite("Database.mdb", "SELECT group_concat(Testo,'|') FROM Operazioni WHERE Testo LIKE '%liente%' AND Testo NOT LIKE 'Aperta%' AND Testo NOT LIKE '%da scheda%'"))
+        Assert.AreEqual("Bianchi", Archivio(remota, "SELECT Cognome FROM Anagrafica"))
+        Assert.AreEqual("0", Archivio(remota, "SELECT count(*) FROM TessereFidelity"))
+        Assert.AreEqual("3", Archivio(remota, "SELECT count(*) FROM Operazioni WHERE Testo='Inserito il Cliente:  Rossi Maria' OR Testo='Modificati i dati del Cliente:  Rossi Anna' OR Testo LIKE 'Eliminato il cliente  (Rossi Anna)%'"))
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+    End Sub
+
+    <Test>
+    Public Sub SchedaClienteSalvaDatiVisiteLACOcchialiEDettagli()
+        SchedaDati(False)
+    End Sub
+
+    <Test>
+    Public Sub SchedaClienteSuMySqlSalvaDatiVisiteLACOcchialiEDettagli()
+        SchedaDati(True)
+    End Sub
+
+    ' The client card's data: the client, visits, contact lenses and their solution, glasses and their
+    ' lenses with the details of lens and frame, the sale conditions, the 21-point exam.
+    Private Shared Sub SchedaDati(ByVal remota As Boolean)
+        Dim z As String = If(remota, "z", "")
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Accedi(messaggi)
+        Try
+            If remota Then PassaAMySql(principale)
+            Archivio(remota, "INSERT INTO Anagrafica (RagioneSociale,Cognome,Nome,DataNascita,DomCitta,Tel2) VALUES ('','Rossi','Maria','1970-05-01 00:00:00','Firenze','055123')")
+            Dim scheda As Form = ApriScheda(principale, remota)
+            ' Client data: SALVA writes them and gives the client a fidelity card.
+            Scrivi(scheda, "TextBox6", "333444555")
+            Premi(scheda, "Button2")
+            ' A new visit: far sphere of both eyes, a note; saved, modified, deleted.
+            Premi(scheda, "Button11")
+            CType(Casella(scheda, "DataGridView1"), DataGridView).Item(0, 0).Value = "-1,25"
+            CType(Casella(scheda, "DataGridView2"), DataGridView).Item(0, 0).Value = "-1,50"
+            Scrivi(scheda, "TextBox10", "Prima visita", "TextBox79", "Dott. Bianchi")
+            Premi(scheda, "Button3")
+            Assert.AreEqual("-1,25|-1,50|Prima visita|Dott. Bianchi|T|1", Archivio(remota, "SELECT SferaDL,SferaSL,Note1,Dottore,Sistema,(SELECT count(*) FROM Scadenzario WHERE VISITA=Visite.ID) FROM Visite"))
+            Scrivi(scheda, "TextBox10", "Controllo")
+            Premi(scheda, "Button1")
+            Assert.AreEqual("Controllo", Archivio(remota, "SELECT Note1 FROM Visite"))
+            Premi(scheda, "Button18")
+            Assert.AreEqual("0", Archivio(remota, "SELECT count(*) FROM Visite"))
+            ' Contact lenses: a new card, the right lens copied to the left, saved; a solution for them.
+            Premi(scheda, "Button7")
+            Scrivi(scheda, "TextBox72", "Lentix", "TextBox71", "Mensile", "TextBox69", "-2,00")
+            Premi(scheda, "Button30")
+            Premi(scheda, "Button32")
+            Assert.AreEqual("Lentix|Mensile|-2,00|Lentix|Mensile|-2,00", Archivio(remota, "SELECT ProduttoreD,ModelloD,SperaD,ProduttoreS,ModelloS,SperaS FROM LentineScheda"))
+            CType(Casella(scheda, "ComboBox16"), ComboBox).SelectedItem = "SOLUZIONE DISINFETTANTE"
+            Scrivi(scheda, "TextBox74", "Perossido", "TextBox75", "Flacone")
+            Premi(scheda, "Button39")
+            Assert.AreEqual("SOLUZIONE DISINFETTANTE|Perossido|Flacone", Archivio(remota, "SELECT CODICE,CampoA2,CampoA3 FROM Table09 WHERE CampoA1=(SELECT ID FROM Anagrafica)"))
+            ' Glasses with their frame, and a right lens.
+            Premi(scheda, "Button12")
+            Scrivi(scheda, "TextBox11", "Ottica Sole", "TextBox12", "Classic", "TextBox13", "M12", "TextBox19", "8001234567895", "TextBox20", "Da vista")
+            Premi(scheda, "Button13")
+            Premi(scheda, "Button15")
+            Scrivi(scheda, "TextBox21", "Progressiva")
+            Premi(scheda, "Button17")
+            Assert.AreEqual("Classic|M12|Ottica Sole|Da vista|Progressiva", Archivio(remota, "SELECT Linea,Modello,Fornitore,o.Note1,l.Note1 FROM Occhiali o JOIN Montature m ON o.Montatura=m.ID JOIN LentiOcchialiDX l ON l.Occhiale=o.ID"))
+            Assert.AreEqual(Archivio(remota, "SELECT ID FROM LentiOcchialiDX"), Casella(scheda, "TextBox47").Text)
+            ' The details of the right lens and of the frame, saved from their forms.
+            Premi(scheda, "Button8")
+            Dim lente As Form = Modulo(z & "DettagliLenteDX")
+            Scrivi(lente, "TextBox3", "Progressiva", "TextBox4", "Zeiss")
+            Premi(lente, "Button2")
+            lente.Close()
+            Premi(scheda, "Button29")
+            Premi(Modulo(z & "DettagliMontatura"), "Button2")
+            Modulo(z & "DettagliMontatura").Close()
+            ' The sale conditions show the client and the frame of the glasses.
+            Premi(scheda, "Button16")
+            Dim condizioni As Form = Modulo("CondizioniVendita")
+            Assert.AreEqual(Archivio(remota, "SELECT ID FROM Anagrafica") & "|Rossi Maria|Classic M12|8001234567895",
+                            String.Join("|", {"TextBox4", "TextBox1", "TextBox3", "TextBox19"}.Select(Function(n) Casella(condizioni, n).Text)))
+            condizioni.Close()
+            ' The 21-point exam: its button shows only with the module (Table19 21P), so the form
+            ' is opened as the button opens it, behind that check.
+            Dim esame As Form = Apri("_21punti")
+            Scrivi(esame, "TextBox2", "+0,50", "TextBox22", "4 D")
+            Premi(esame, "Button1")
+            esame.Close()
+            scheda.Close()
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual("055123|333444555|1", Archivio(remota, "SELECT Tel2,Cell1,(SELECT count(*) FROM TessereFidelity WHERE IDCliente=Anagrafica.ID) FROM Anagrafica"))
+        Assert.AreEqual("Progressiva|Zeiss", Archivio(remota, "SELECT TipoLente,Fornitore FROM DettaglioLenteDX WHERE Lente=(SELECT ID FROM LentiOcchialiDX)"))
+        Assert.AreEqual("1", Archivio(remota, "SELECT count(*) FROM DettaglioMontatura WHERE Occhiale=(SELECT ID FROM Occhiali)"))
+        Assert.AreEqual("+0,50|4 D", Archivio(remota, "SELECT CampoA3,CampoA23 FROM Scheda21Punti WHERE CampoA1=(SELECT ID FROM Anagrafica)"))
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+    End Sub
+
+    <Test>
+    Public Sub SchedaClienteStampaVisitaSchedaConformitaPrivacyELettera()
+        SchedaStampe(False)
+    End Sub
+
+    <Test>
+    Public Sub SchedaClienteSuMySqlStampaVisitaSchedaConformitaPrivacyELettera()
+        SchedaStampe(True)
+    End Sub
+
+    ' The client card's prints, and the client's payments and work in progress.
+    Private Shared Sub SchedaStampe(ByVal remota As Boolean)
+        Dim z As String = If(remota, "z", "")
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Accedi(messaggi)
+        Try
+            If remota Then PassaAMySql(principale)
+            Archivio(remota, "INSERT INTO DatiFatture (ID,Nome,Via,N,CAP,Citta,Stato,Piva,CF,Reg,Logo) VALUES (0,'Ottica Sole','Via Roma','1','50100','Firenze','Italia','01234567890','','','')")
+            Archivio(remota, "INSERT INTO Anagrafica (RagioneSociale,Cognome,Nome,DataNascita,DomCitta,Tel2) VALUES ('','Rossi','Maria','1970-05-01 00:00:00','Firenze','055123')")
+            Dim scheda As Form = ApriScheda(principale, remota)
+            Premi(scheda, "Button11")
+            Premi(scheda, "Button3")
+            ' Each print as the card opens it: the visit, the card, the 93/42 conformity of the
+            ' glasses and of the contact lenses, a letter, the privacy consent (answered Yes), the
+            ' contact lens card.
+            StampaInPDF(Sub()
+                            For Each voce As String() In {New String() {"Button21", "Stampavisite"}, New String() {"Button22", z & "StampaSchedaCliente"},
+                                                          New String() {"Button23", z & "StampaConformita"}, New String() {"Button52", "StampaconformitaLAC"}}
+                                Premi(scheda, voce(0))
+                                Premi(Modulo(voce(1)), "Button1")
+                                Modulo(voce(1)).Close()
+                            Next
+                            Premi(scheda, "Button36")
+                            Dim lettera As Form = Modulo(z & "Lettere")
+                            Scrivi(lettera, "TextBox3", "Gentile cliente, le sue lenti sono pronte.")
+                            Premi(lettera, "Button1")
+                            Premi(scheda, "Button25")
+                            Premi(scheda, "Button45")
+                        End Sub, 7)
+            ' Payments, and work and orders, of the client.
+            Premi(scheda, "Button27")
+            Assert.IsTrue(Modulo(z & "SituazionePagamenti").Visible)
+            Premi(scheda, "Button26")
+            Assert.AreEqual("Rossi", Casella(Modulo(z & "LavorazioniOrdinazioni"), "TextBox1").Text)
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual("1", Archivio(remota, "SELECT count(*) FROM Privacy"))
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+    End Sub
+
+    <Test>
+    Public Sub SchedaClienteScriveUnaMailAlCliente()
+        Dim posta As String = Path.Combine(Application.StartupPath, "PostaClienti")
+        If Directory.Exists(posta) Then Directory.Delete(posta, True)
+        Dim smtp As Process = Process.Start(New ProcessStartInfo("mono", """" & Path.Combine(Application.StartupPath, "Smtp.exe") & """ 25 """ & posta & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        smtp.StandardOutput.ReadLine() ' listening
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Accedi(messaggi)
+        Try
+            Sqlite("Database.mdb", "INSERT INTO DatiMail (ID,Mail,Mittente) VALUES (0,'negozio@ottica.example','Ottica Sole')")
+            Sqlite("Database.mdb", "INSERT INTO SMTP (ID,SMTP) VALUES (0,'127.0.0.1')")
+            Sqlite("Database.mdb", "INSERT INTO Anagrafica (RagioneSociale,Cognome,Nome,DataNascita,Mail1) VALUES ('','Rossi','Maria','1970-05-01 00:00:00','maria@example.org')")
+            Dim scheda As Form = ApriScheda(principale, False)
+            ' An e-mail to the client, through the SMTP stand-in.
+            Premi(scheda, "Button19")
+            Dim mail As Form = Modulo("ScriviMail")
+            Assert.AreEqual("maria@example.org", Casella(mail, "TextBox4").Text)
+            Scrivi(mail, "TextBox6", "Occhiali pronti", "TextBox3", "Gli occhiali sono pronti.")
+            Premi(mail, "Button1")
+        Finally
+            Esci(principale)
+            smtp.Kill()
+        End Try
+        Dim testo As String = File.ReadAllText(Directory.GetFiles(posta, "*.eml").Single())
+        StringAssert.Contains("To: maria@example.org", testo)
+        StringAssert.Contains("Subject: Occhiali pronti", testo)
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+    End Sub
+
+    <Test>
+    Public Sub SituazioneBusteNuovaModificaStampaEdElimina()
+        Buste(False)
+    End Sub
+
+    <Test>
+    Public Sub SituazioneBusteSuMySqlNuovaModificaStampaEdElimina()
+        Buste(True)
+    End Sub
+
+    ' Job envelopes: one made from the card of a client (BUSTA LAVORO), then Anagrafiche > Situazione
+    ' Buste: found by the client, modified, printed, deleted.
+    Private Shared Sub Buste(ByVal remota As Boolean)
+        Dim z As String = If(remota, "z", "")
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Accedi(messaggi)
+        Try
+            If remota Then
+                PassaAMySql(principale)
+                ' The station's owner, as the copy of the register to the server (ImportDB) leaves it there.
+                MariaDB("INSERT INTO Utente2 (ID,Nome) VALUES (1,'Mario')")
+            End If
+            Archivio(remota, "INSERT INTO DatiFatture (ID,Nome,Via,N,CAP,Citta,Stato,Piva,CF,Reg,Logo) VALUES (0,'Ottica Sole','Via Roma','1','50100','Firenze','Italia','01234567890','','','')")
+            Archivio(remota, "INSERT INTO Anagrafica (RagioneSociale,Cognome,Nome,DataNascita) VALUES ('','Rossi','Maria','1970-05-01 00:00:00'),('','Bianchi','Luca','1980-01-01 00:00:00')")
+            ' A new envelope, from the card of the client: prices above the deposit, compiled today.
+            Dim scheda As Form = ApriScheda(principale, remota)
+            Dim cliente As String = Casella(scheda, "TextBox1").Text & " " & Casella(scheda, "TextBox2").Text
+            Premi(scheda, "Button37")
+            Dim buste As Form = Modulo(z & "Stampabusta")
+            Attendi(Function() buste.Visible)
+            Assert.AreEqual(cliente, CType(Casella(buste, "ComboBox1"), ComboBox).Text)
+            Scrivi(buste, "TextBox6", "120,00", "TextBox7", "80,00", "TextBox11", "50,00")
+            CType(Casella(buste, "CheckBox7"), CheckBox).Checked = True
+            Premi(buste, "Button4")
+            buste.Close()
+            scheda.Close()
+            Assert.AreEqual("1", Archivio(remota, "SELECT count(*) FROM Table08,Scadenzario WHERE CODICE='buste' AND CampoD1=120 AND CampoD2=80 AND CampoV1=50 AND CampoA7='Si' AND Buste=Table08.ID AND Campo2='Acconto' AND Cliente=CampoA1"))
+            ' Anagrafiche > Situazione Buste: the envelopes of the client chosen; the one chosen in the list,
+            ' its deposit raised to the total, modified and its reminder done; printed; deleted.
+            Programma.Premi(principale, "SituazioneBusteToolStripMenuItem")
+            buste = Modulo(z & "Stampabusta")
+            Attendi(Function() buste.Visible)
+            Dim clienti As ComboBox = Casella(buste, "ComboBox1")
+            Assert.AreEqual({"Bianchi Luca", "Rossi Maria"}, clienti.Items.Cast(Of String).ToArray())
+            Dim griglia As DataGridView = Casella(buste, "DataGridView1")
+            clienti.SelectedIndex = 1 - clienti.Items.IndexOf(cliente)
+            Assert.AreEqual(0, griglia.RowCount)
+            clienti.SelectedIndex = clienti.Items.IndexOf(cliente)
+            Assert.AreEqual(1, griglia.RowCount)
+            Assert.AreEqual(cliente, griglia.Item(5, 0).Value)
+            Clicca(buste, griglia, 0)
+            Assert.AreEqual("120", Casella(buste, "TextBox6").Text)
+            Scrivi(buste, "TextBox11", "200,00")
+            Premi(buste, "Button3")
+            Assert.AreEqual("1", Archivio(remota, "SELECT count(*) FROM Table08,Scadenzario WHERE Buste=Table08.ID AND CampoV1=200 AND Fatto='S'"))
+            StampaInPDF(Sub() Premi(buste, "Button1"))
+            Clicca(buste, griglia, 0)
+            RispondiSi("Eliminare definitivamente la busta", Sub() Premi(buste, "Button5"))
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual("0", Archivio(remota, "SELECT count(*) FROM Table08"))
+        Assert.AreEqual("Busta Salvata.|Busta Modificata.", String.Join("|", messaggi.Where(Function(m) m.StartsWith("Busta"))))
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+    End Sub
+
+    <Test>
+    Public Sub RubricaTelefonicaCercaEApreLaSchedaDelTrovato()
+        Rubrica(False)
+    End Sub
+
+    <Test>
+    Public Sub RubricaTelefonicaSuMySqlCercaEApreLaSchedaDelTrovato()
+        Rubrica(True)
+    End Sub
+
+    ' Anagrafiche > Rubrica Telefonica: a client found by surname, and the card opened on it.
+    Private Shared Sub Rubrica(ByVal remota As Boolean)
+        Dim z As String = If(remota, "z", "")
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Accedi(messaggi)
+        Try
+            If remota Then PassaAMySql(principale)
+            Archivio(remota, "INSERT INTO Anagrafica (RagioneSociale,Cognome,Nome,DataNascita,Tel1) VALUES ('','Rossi','Maria','1970-05-01 00:00:00','055123'),('','Bianchi','Luca','1980-01-01 00:00:00','06123')")
+            Programma.Premi(principale, "RubricaTelefonicaToolStripMenuItem")
+            Dim rubrica As Form = Modulo(z & "RubricaTelefonica")
+            Attendi(Function() rubrica.Visible)
+            CType(Casella(rubrica, "CheckBox1"), CheckBox).Checked = True ' CLIENTI
+            CType(Casella(rubrica, "RadioButton2"), RadioButton).Checked = True ' Cognome
+            Scrivi(rubrica, "TextBox1", "Bian")
+            Premi(rubrica, "Button1")
+            Dim griglia As DataGridView = Casella(rubrica, "DataGridView4")
+            Assert.AreEqual("CLIENTE Bianchi Luca 06123", String.Join(" ", {1, 3, 4, 5}.Select(Function(c) griglia.Item(c, 0).Value)))
+            Assert.AreEqual(1, griglia.RowCount)
+            ' A double click on the row found opens its client's card.
+            griglia.CurrentCell = griglia.Item(2, 0)
+            rubrica.GetType().GetMethod("DataGridView4_CellDoubleClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(rubrica, New Object() {griglia, New DataGridViewCellEventArgs(2, 0)})
+            Dim scheda As Form = Modulo(z & "SchedaCliente")
+            Attendi(Function() scheda.Visible)
+            Assert.AreEqual("Bianchi Luca", Casella(scheda, "TextBox1").Text & " " & Casella(scheda, "TextBox2").Text)
+        Finally
+            Esci(principale)
+        End Try
         Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
     End Sub
 
@@ -95,240 +378,32 @@ Public Class Clienti
                         File.ReadAllLines(contatti).Take(3).ToArray())
     End Sub
 
-    <Test>
-    Public Sub SchedaClienteSalvaDatiVisiteLACSoluzioniEOcchiali()
-        Dim messaggi As New List(Of String)
-        Dim principale As Form = Accedi(messaggi)
-        Try
-            Sqlite("Database.mdb", "INSERT INTO Anagrafica (RagioneSociale,Cognome,Nome,DataNascita,DomCitta,Tel2) VALUES ('','Rossi','Maria','1970-05-01 00:00:00','Firenze','055123')")
-            Dim scheda As Form = ApriScheda(principale)
-            ' Client data: SALVA writes them and gives the client a fidelity card.
-            Scrivi(scheda, "TextBox6", "333444555")
-            Premi(scheda, "Button2")
-            ' A new visit: far sphere of both eyes, near addition, a note; saved, modified, deleted.
-            Premi(scheda, "Button11")
-            Dim destro As DataGridView = Casella(scheda, "DataGridView1")
-            destro.Item(0, 0).Value = "-1,25"
-            CType(Casella(scheda, "DataGridView2"), DataGridView).Item(0, 0).Value = "-1,50"
-            Scrivi(scheda, "TextBox10", "Prima visita", "TextBox79", "Dott. Bianchi")
-            Premi(scheda, "Button3")
-            Assert.AreEqual("-1,25|-1,50|Prima visita|Dott. Bianchi|T", Sqlite("Database.mdb", "SELECT SferaDL,SferaSL,Note1,Dottore,Sistema FROM Visite"))
-            Assert.AreEqual("1", Sqlite("Database.mdb", "SELECT count(*) FROM Scadenzario WHERE VISITA=(SELECT ID FROM Visite)"))
-            Scrivi(scheda, "TextBox10", "Controllo")
-            Premi(scheda, "Button1")
-            Assert.AreEqual("Controllo", Sqlite("Database.mdb", "SELECT Note1 FROM Visite"))
-            Premi(scheda, "Button18")
-            Assert.AreEqual("0", Sqlite("Database.mdb", "SELECT count(*) FROM Visite"))
-            ' Contact lenses: a new card, the right lens copied to the left, saved.
-            Premi(scheda, "Button7")
-            Scrivi(scheda, "TextBox72", "Lentix", "TextBox71", "Mensile", "TextBox69", "-2,00")
-            Premi(scheda, "Button30")
-            Premi(scheda, "Button32")
-            Assert.AreEqual("Lentix|Mensile|-2,00|Lentix|Mensile|-2,00", Sqlite("Database.mdb", "SELECT ProduttoreD,ModelloD,SperaD,ProduttoreS,ModelloS,SperaS FROM LentineScheda"))
-            ' A solution for the lenses.
-            CType(Casella(scheda, "ComboBox16"), ComboBox).SelectedItem = "SOLUZIONE DISINFETTANTE"
-            Scrivi(scheda, "TextBox74", "Perossido", "TextBox75", "Flacone")
-            Premi(scheda, "Button39")
-            Assert.AreEqual("SOLUZIONE DISINFETTANTE|Perossido|Flacone", Sqlite("Database.mdb", "SELECT CODICE,CampoA2,CampoA3 FROM Table09 WHERE CampoA1=(SELECT ID FROM Anagrafica)"))
-            ' Glasses with their frame, and a right lens.
-            Premi(scheda, "Button12")
-            Scrivi(scheda, "TextBox11", "Ottica Sole", "TextBox12", "Classic", "TextBox13", "M12", "TextBox20", "Da vista")
-            Premi(scheda, "Button13")
-            Premi(scheda, "Button15")
-            Scrivi(scheda, "TextBox21", "Progressiva")
-            Premi(scheda, "Button17")
-            Assert.AreEqual("Classic|M12|Ottica Sole|Da vista|Progressiva", Sqlite("Database.mdb", "SELECT Linea,Modello,Fornitore,o.Note1,l.Note1 FROM Occhiali o JOIN Montature m ON o.Montatura=m.ID JOIN LentiOcchialiDX l ON l.Occhiale=o.ID"))
-            Assert.AreEqual(Sqlite("Database.mdb", "SELECT ID FROM LentiOcchialiDX"), Casella(scheda, "TextBox47").Text)
-            scheda.Close()
-        Finally
-            Esci(principale)
-        End Try
-        Assert.AreEqual("055123|333444555", Sqlite("Database.mdb", "SELECT Tel2,Cell1 FROM Anagrafica"))
-        Assert.AreEqual("1", Sqlite("Database.mdb", "SELECT count(*) FROM TessereFidelity WHERE IDCliente=(SELECT ID FROM Anagrafica)"))
-        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
-    End Sub
-
-    <Test>
-    Public Sub SchedaClienteStampaVisitaSchedaConformitaPrivacyELettera()
-        Dim messaggi As New List(Of String)
-        Dim principale As Form = Accedi(messaggi)
-        Dim pdf As String()
-        Try
-            Sqlite("Database.mdb", "INSERT INTO DatiFatture (ID,Nome,Via,N,CAP,Citta,Stato,Piva,CF,Reg,Logo) VALUES (0,'Ottica Sole','Via Roma','1','50100','Firenze','Italia','01234567890','','','')")
-            Sqlite("Database.mdb", "INSERT INTO Anagrafica (RagioneSociale,Cognome,Nome,DataNascita,DomCitta,Tel2) VALUES ('','Rossi','Maria','1970-05-01 00:00:00','Firenze','055123')")
-            Dim scheda As Form = ApriScheda(principale)
-            Premi(scheda, "Button11")
-            Premi(scheda, "Button3")
-            ' Each print as the card opens it: the visit, the card, the 93/42 conformity of the
-            ' glasses and of the contact lenses, a letter; then the privacy consent, answered Yes.
-            pdf = StampaInPDF(Sub()
-                                  For Each voce As String() In {New String() {"Button21", "Stampavisite", "Button1"}, New String() {"Button22", "StampaSchedaCliente", "Button1"},
-                                                                New String() {"Button23", "StampaConformita", "Button1"}, New String() {"Button52", "StampaconformitaLAC", "Button1"}}
-                                      Premi(scheda, voce(0))
-                                      Premi(Modulo(voce(1)), voce(2))
-                                      Modulo(voce(1)).Close()
-                                  Next
-                                  Premi(scheda, "Button36")
-                                  Dim lettera As Form = Modulo("Lettere")
-                                  Scrivi(lettera, "TextBox3", "Gentile cliente, le sue lenti sono pronte.")
-                                  Premi(lettera, "Button1")
-                                  Premi(scheda, "Button25")
-                              End Sub, 6)
-        Finally
-            Esci(principale)
-        End Try
-        Assert.AreEqual("1", Sqlite("Database.mdb", "SELECT count(*) FROM Privacy"))
-        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
-    End Sub
-
-    <Test>
-    Public Sub SchedaClienteDettagliCondizioni21PuntiEMail()
-        Dim posta As String = Path.Combine(Application.StartupPath, "PostaClienti")
-        If Directory.Exists(posta) Then Directory.Delete(posta, True)
-        Dim smtp As Process = Process.Start(New ProcessStartInfo("mono", """" & Path.Combine(Application.StartupPath, "Smtp.exe") & """ 25 """ & posta & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
-        smtp.StandardOutput.ReadLine() ' listening
-        Dim messaggi As New List(Of String)
-        Dim principale As Form = Accedi(messaggi)
-        Try
-            Sqlite("Database.mdb", "INSERT INTO DatiMail (ID,Mail,Mittente) VALUES (0,'negozio@ottica.example','Ottica Sole')")
-            Sqlite("Database.mdb", "INSERT INTO SMTP (ID,SMTP) VALUES (0,'127.0.0.1')")
-            Sqlite("Database.mdb", "INSERT INTO Anagrafica (RagioneSociale,Cognome,Nome,DataNascita,Mail1) VALUES ('','Rossi','Maria','1970-05-01 00:00:00','maria@example.org')")
-            Dim scheda As Form = ApriScheda(principale)
-            Premi(scheda, "Button12")
-            Scrivi(scheda, "TextBox12", "Classic", "TextBox13", "M12", "TextBox19", "8001234567895")
-            Premi(scheda, "Button13")
-            Premi(scheda, "Button15")
-            Premi(scheda, "Button17")
-            ' The details of the right lens and of the frame, saved from their forms.
-            Premi(scheda, "Button8")
-            Dim lente As Form = Modulo("DettagliLenteDX")
-            Scrivi(lente, "TextBox3", "Progressiva", "TextBox4", "Zeiss")
-            Premi(lente, "Button2")
-            lente.Close()
-            Premi(scheda, "Button29")
-            Premi(Modulo("DettagliMontatura"), "Button2")
-            Modulo("DettagliMontatura").Close()
-            ' The sale conditions show the client and the frame of the glasses.
-            Premi(scheda, "Button16")
-            Dim condizioni As Form = Modulo("CondizioniVendita")
-            Assert.AreEqual(Sqlite("Database.mdb", "SELECT ID FROM Anagrafica") & "|Rossi Maria|Classic M12|8001234567895",
-                            String.Join("|", {"TextBox4", "TextBox1", "TextBox3", "TextBox19"}.Select(Function(n) Casella(condizioni, n).Text)))
-            condizioni.Close()
-            ' The 21-point exam: its button shows only with the module (Table19 21P), so the form
-            ' is opened as the button opens it, behind that check.
-            Dim esame As Form = Apri("_21punti")
-            Scrivi(esame, "TextBox2", "+0,50", "TextBox22", "4 D")
-            Premi(esame, "Button1")
-            esame.Close()
-            ' An e-mail to the client, through the SMTP stand-in.
-            Premi(scheda, "Button19")
-            Dim mail As Form = Modulo("ScriviMail")
-            Assert.AreEqual("maria@example.org", Casella(mail, "TextBox4").Text)
-            Scrivi(mail, "TextBox6", "Occhiali pronti", "TextBox3", "Gli occhiali sono pronti.")
-            Premi(mail, "Button1")
-        Finally
-            Esci(principale)
-            smtp.Kill()
-        End Try
-        Assert.AreEqual("Progressiva|Zeiss", Sqlite("Database.mdb", "SELECT TipoLente,Fornitore FROM DettaglioLenteDX WHERE Lente=(SELECT ID FROM LentiOcchialiDX)"))
-        Assert.AreEqual("1", Sqlite("Database.mdb", "SELECT count(*) FROM DettaglioMontatura WHERE Occhiale=(SELECT ID FROM Occhiali)"))
-        Assert.AreEqual("+0,50|4 D", Sqlite("Database.mdb", "SELECT CampoA3,CampoA23 FROM Scheda21Punti WHERE CampoA1=(SELECT ID FROM Anagrafica)"))
-        Dim testo As String = File.ReadAllText(Directory.GetFiles(posta, "*.eml").Single())
-        StringAssert.Contains("To: maria@example.org", testo)
-        StringAssert.Contains("Subject: Occhiali pronti", testo)
-        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
-    End Sub
-
-    <Test>
-    Public Sub SituazioneBusteNuovaModificaStampaEdElimina()
-        Dim messaggi As New List(Of String)
-        Dim principale As Form = Accedi(messaggi)
-        Dim pdf As String()
-        Try
-            Sqlite("Database.mdb", "INSERT INTO DatiFatture (ID,Nome,Via,N,CAP,Citta,Stato,Piva,CF,Reg,Logo) VALUES (0,'Ottica Sole','Via Roma','1','50100','Firenze','Italia','01234567890','','','')")
-            Sqlite("Database.mdb", "INSERT INTO Anagrafica (RagioneSociale,Cognome,Nome,DataNascita) VALUES ('','Rossi','Maria','1970-05-01 00:00:00'),('','Bianchi','Luca','1980-01-01 00:00:00')")
-            ' A new envelope, from the card of the client (BUSTA LAVORO): prices above the deposit, compiled today.
-            Dim scheda As Form = ApriScheda(principale)
-            Dim griglia As DataGridView = Casella(Modulo("AnagraficaClienti"), "DataGridView1")
-            Premi(scheda, "Button37")
-            Dim buste As Form = Modulo("Stampabusta")
-            Attendi(Function() buste.Visible)
-            Assert.AreEqual("Bianchi Luca", CType(Casella(buste, "ComboBox1"), ComboBox).Text)
-            Scrivi(buste, "TextBox6", "120,00", "TextBox7", "80,00", "TextBox11", "50,00")
-            CType(Casella(buste, "CheckBox7"), CheckBox).Checked = True
-            Premi(buste, "Button4")
-            buste.Close()
-            scheda.Close()
-            Dim IDCliente As String = Sqlite("Database.mdb", "SELECT ID FROM Anagrafica WHERE Cognome='Bianchi'")
-            Assert.AreEqual(IDCliente & "|120.0|80.0|50.0|Si", Sqlite("Database.mdb", "SELECT CampoA1,CampoD1,CampoD2,CampoV1,CampoA7 FROM Table08 WHERE CODICE='buste'"))
-            Assert.AreEqual("Acconto|" & IDCliente, Sqlite("Database.mdb", "SELECT Campo2,Cliente FROM Scadenzario WHERE Buste=(SELECT ID FROM Table08)"))
-            ' Anagrafiche > Situazione Buste: the envelopes of the client chosen; the one chosen in the list,
-            ' its deposit raised to the total, modified and its reminder done; printed; deleted.
-            Programma.Premi(principale, "SituazioneBusteToolStripMenuItem")
-            buste = Modulo("Stampabusta")
-            Attendi(Function() buste.Visible)
-            Dim clienti As ComboBox = Casella(buste, "ComboBox1")
-            Assert.AreEqual({"Bianchi Luca", "Rossi Maria"}, clienti.Items.Cast(Of String).ToArray())
-            griglia = Casella(buste, "DataGridView1")
-            clienti.SelectedIndex = 1
-            Assert.AreEqual(0, griglia.RowCount)
-            clienti.SelectedIndex = 0
-            Assert.AreEqual(1, griglia.RowCount)
-            Assert.AreEqual("Bianchi Luca", griglia.Item(5, 0).Value)
-            Clicca(buste, griglia, 0)
-            Assert.AreEqual("120", Casella(buste, "TextBox6").Text)
-            Scrivi(buste, "TextBox11", "200,00")
-            Premi(buste, "Button3")
-            Assert.AreEqual("200.0|S", Sqlite("Database.mdb", "SELECT CampoV1,Fatto FROM Table08,Scadenzario WHERE Buste=Table08.ID"))
-            pdf = StampaInPDF(Sub() Premi(buste, "Button1"))
-            Clicca(buste, griglia, 0)
-            RispondiSi("Eliminare definitivamente la busta", Sub() Premi(buste, "Button5"))
-        Finally
-            Esci(principale)
-        End Try
-        Assert.AreEqual("0", Sqlite("Database.mdb", "SELECT count(*) FROM Table08"))
-        Assert.AreEqual("Busta Salvata.|Busta Modificata.", String.Join("|", messaggi.Where(Function(m) m.StartsWith("Busta"))))
-        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
-    End Sub
-
-    <Test>
-    Public Sub RubricaTelefonicaCercaEApreLaSchedaDelTrovato()
-        Dim messaggi As New List(Of String)
-        Dim principale As Form = Accedi(messaggi)
-        Try
-            Sqlite("Database.mdb", "INSERT INTO Anagrafica (RagioneSociale,Cognome,Nome,DataNascita,Tel1) VALUES ('','Rossi','Maria','1970-05-01 00:00:00','055123'),('','Bianchi','Luca','1980-01-01 00:00:00','06123')")
-            Programma.Premi(principale, "RubricaTelefonicaToolStripMenuItem")
-            Dim rubrica As Form = Modulo("RubricaTelefonica")
-            Attendi(Function() rubrica.Visible)
-            CType(Casella(rubrica, "CheckBox1"), CheckBox).Checked = True ' CLIENTI
-            CType(Casella(rubrica, "RadioButton2"), RadioButton).Checked = True ' Cognome
-            Scrivi(rubrica, "TextBox1", "Bian")
-            Premi(rubrica, "Button1")
-            Dim griglia As DataGridView = Casella(rubrica, "DataGridView4")
-            Assert.AreEqual("CLIENTE Bianchi Luca 06123", String.Join(" ", {1, 3, 4, 5}.Select(Function(c) griglia.Item(c, 0).Value)))
-            Assert.AreEqual(1, griglia.RowCount)
-            ' A double click on the row found opens its client's card.
-            griglia.CurrentCell = griglia.Item(2, 0)
-            rubrica.GetType().GetMethod("DataGridView4_CellDoubleClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(rubrica, New Object() {griglia, New DataGridViewCellEventArgs(2, 0)})
-            Dim scheda As Form = Modulo("SchedaCliente")
-            Attendi(Function() scheda.Visible)
-            Assert.AreEqual("Bianchi Luca", Casella(scheda, "TextBox1").Text & " " & Casella(scheda, "TextBox2").Text)
-        Finally
-            Esci(principale)
-        End Try
-        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
-    End Sub
-
     ' The card of the first client of the register, opened as the user opens it: Anagrafiche >
-    ' Anagrafica Clienti, VISUALIZZA LA SCHEDA.
-    Private Shared Function ApriScheda(ByVal principale As Form) As Form
+    ' Anagrafica Clienti (the z register lists on CERCA), VISUALIZZA LA SCHEDA.
+    Private Shared Function ApriScheda(ByVal principale As Form, ByVal remota As Boolean) As Form
+        Dim z As String = If(remota, "z", "")
         Programma.Premi(principale, "ClientiToolStripMenuItem1")
-        Dim registro As Form = Modulo("AnagraficaClienti")
+        Dim registro As Form = Modulo(z & "AnagraficaClienti")
         Attendi(Function() registro.Visible)
+        If remota Then Premi(registro, "Button4")
         Premi(registro, "Button5")
-        Dim scheda As Form = Modulo("SchedaCliente")
+        Dim scheda As Form = Modulo(z & "SchedaCliente")
         Attendi(Function() scheda.Visible)
         Return scheda
+    End Function
+
+    ' The register's clients whose surname begins with testo, as CERCA lists them.
+    Private Shared Function Cerca(ByVal registro As Form, ByVal testo As String) As DataGridView
+        CType(Casella(registro, "RadioButton2"), RadioButton).Checked = True ' Cognome
+        Scrivi(registro, "TextBox1", testo)
+        Premi(registro, "Button4")
+        Return Casella(registro, "DataGridView1")
+    End Function
+
+    ' sql run on the storage of the job, Database.mdb or MariaDB (remota): a precondition written, or
+    ' a result read back.
+    Private Shared Function Archivio(ByVal remota As Boolean, ByVal sql As String) As String
+        Return If(remota, MariaDB(sql), Sqlite("Database.mdb", sql))
     End Function
 
     ' The PDFs that a print started by azione gives on the cups-pdf printer (stubs/print/setup).
@@ -394,6 +469,20 @@ Public Class Clienti
             condiviso.Start()
         End Try
     End Sub
+
+    ' The rows of sql on the MariaDB of the tests, as Sqlite gives them: values joined by |, rows by lines.
+    Private Shared Function MariaDB(ByVal sql As String) As String
+        Using cn As New MySql.Data.MySqlClient.MySqlConnection("Data Source=127.0.0.1;Database=contabilita;User=ottica;Password=ottica;")
+            cn.Open()
+            Dim righe As New List(Of String)
+            Using lettore As MySql.Data.MySqlClient.MySqlDataReader = New MySql.Data.MySqlClient.MySqlCommand(sql, cn).ExecuteReader()
+                While lettore.Read()
+                    righe.Add(String.Join("|", Enumerable.Range(0, lettore.FieldCount).Select(Function(i) lettore(i).ToString)))
+                End While
+            End Using
+            Return String.Join(vbLf, righe)
+        End Using
+    End Function
 
     ' A row of the form's DataGridView1 clicked with the left button (its MouseClick handler).
     Private Shared Sub Clicca(ByVal form As Form, ByVal griglia As DataGridView, ByVal riga As Integer)

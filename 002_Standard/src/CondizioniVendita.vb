@@ -4,6 +4,9 @@
 ''' </summary>
 Public Class CondizioniVendita
 
+    ' The client card that opened the form (zSchedaCliente on the MySQL server).
+    Private ReadOnly SchedaCliente As SchedaCliente = Global.Standard.SchedaCliente.Aperta
+
     Private Sub CondizioniVendita_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Principale.Audio("Open")
         TextBox4.Text = SchedaCliente.TextBox35.Text

@@ -27,10 +27,6 @@ Partial Public Class SchedaCliente
         End If
         Dim datapassaggio As Date = DateTimePicker2.Value.Date
         Dim datascadenzapass As Date = DateTimePicker3.Value.Date
-        Dim dataacquisto_non_in_uso, datascadenza As Object
-        dataacquisto_non_in_uso = DateTimePicker2.Value.Date.Month & "/" & DateTimePicker2.Value.Date.Day & "/" & DateTimePicker2.Value.Date.Year
-
-        datascadenza = DateTimePicker3.Value.Date.Month & "/" & DateTimePicker3.Value.Date.Day & "/" & DateTimePicker3.Value.Date.Year
         Dim ora_mod As Object = Date.Now.Hour.ToString
         TextBox52.Text = TextBox52.Text.Replace("'", "''")
         TextBox53.Text = TextBox53.Text.Replace("'", "''")
@@ -58,28 +54,32 @@ Partial Public Class SchedaCliente
         stringsql += "ProduttoreD,ModelloD,SperaD,CilindroD,AsseD,RBaseD,DiametroD,"
         stringsql += "ProduttoreS,ModelloS,SperaS,CilindroS,AsseS,RBaseS,DiametroS,"
         stringsql += "NOTE1,NOTE2,NOTE3,NOTE4,MaterialeD,MaterialeS,ADDizionaleD,ADDizionaleS,BarcodeDX,BarcodeSX) VALUES ("
-        stringsql += ID & ",'" & datapassaggio & "','" & datascadenzapass & "',"
+        stringsql += ID & ",?,?,"
         stringsql += "'" & TextBox72.Text & "','" & TextBox71.Text & "','" & TextBox69.Text & "','" & TextBox68.Text & "','" & TextBox67.Text & "','" & TextBox64.Text & "','" & TextBox63.Text & "',"
         stringsql += "'" & TextBox61.Text & "','" & TextBox60.Text & "','" & TextBox58.Text & "','" & TextBox57.Text & "','" & TextBox56.Text & "','" & TextBox53.Text & "','" & TextBox52.Text & "',"
         stringsql += "'" & network(0) & "','" & network(1) & "','" & network(2) & "','" & network(3) & "','" & TextBox85.Text & "','" & TextBox86.Text & "','" & TextBox91.Text & "','" & TextBox92.Text & "','" & TextBox88.Text & "','" & TextBox87.Text & "')"
-        Dim objCommand = New OleDbCommand(stringsql, objConnection)
+        Dim objCommand = NuovoComando(objConnection, stringsql)
+        objCommand.Parameters.AddWithValue("?", datapassaggio)
+        objCommand.Parameters.AddWithValue("?", datascadenzapass)
         Dim objDataAdapter = CType(objCommand.ExecuteScalar(), OleDbDataAdapter)
         stringsql = "SELECT Max(ID) FROM LentineScheda"
-        Dim objCommandForm = New OleDbCommand(stringsql, objConnection)
-        Dim myReaderMID As OleDbDataReader
+        Dim objCommandForm = NuovoComando(objConnection, stringsql)
+        Dim myReaderMID As Common.DbDataReader
         myReaderMID = objCommandForm.ExecuteReader()
         myReaderMID.Read()
         Dim LAC As Object
         LAC = myReaderMID(0)
         myReaderMID.Close()
         stringsql = "INSERT INTO Scadenzario (Data,Orario,Campo1,Campo2,Campo3,Nota1,Nota2,Nota3,Nota4,"
-        stringsql += "Datainserimento,Campo4,Campo5,Campo6,LAC,Cliente) VALUES (#" & datascadenza & "#,"
+        stringsql += "Datainserimento,Campo4,Campo5,Campo6,LAC,Cliente) VALUES (?,"
         stringsql += ora_mod & ","
         stringsql += "'" & Principale.TextBox6.Text.Replace("'", "''") & "','Ricontatto','" & TextBox5.Text.Replace("'", "''") & "',"
-        stringsql += "'(Scadenza L.A.C.) " & network(0) & "','" & network(1) & "','" & network(2) & "','" & network(3) & "',#" & dataacquisto_non_in_uso & "#,"
+        stringsql += "'(Scadenza L.A.C.) " & network(0) & "','" & network(1) & "','" & network(2) & "','" & network(3) & "',?,"
         stringsql += "'" & TextBox1.Text.Replace("'", "''") & " " & TextBox2.Text.Replace("'", "''") & "','Vendita',"
         stringsql += "'" & TextBox6.Text.Replace("'", "''") & "'," & LAC & "," & ID & ")"
-        Dim objCommand1 = New OleDbCommand(stringsql, objConnection)
+        Dim objCommand1 = NuovoComando(objConnection, stringsql)
+        objCommand1.Parameters.AddWithValue("?", datascadenzapass)
+        objCommand1.Parameters.AddWithValue("?", datapassaggio)
         Dim objDataAdapter1 = CType(objCommand1.ExecuteScalar(), OleDbDataAdapter)
 
         TextBox52.Text = TextBox52.Text.Replace("''", "'")
@@ -111,8 +111,9 @@ Partial Public Class SchedaCliente
         utente = utente.Replace("'", "''")
         TextBox1.Text = TextBox1.Text.Replace("'", "''")
         TextBox2.Text = TextBox2.Text.Replace("'", "''")
-        stringsql = "INSERT INTO Operazioni (Data,Ora,Testo,Utente) VALUES ('" & Now.Date & "','" & Now.Hour & ":" & Now.Minute & "','" & "Modificati i dati Lentine del Cliente: " & TextBox1.Text & " " & TextBox2.Text & "','" & utente & "');"
-        Dim objCommand2 = New OleDbCommand(stringsql, objConnection)
+        stringsql = "INSERT INTO Operazioni (Data,Ora,Testo,Utente) VALUES (?,'" & Now.Hour & ":" & Now.Minute & "','" & "Modificati i dati Lentine del Cliente: " & TextBox1.Text & " " & TextBox2.Text & "','" & utente & "');"
+        Dim objCommand2 = NuovoComando(objConnection, stringsql)
+        objCommand2.Parameters.AddWithValue("?", Now.Date)
         Dim objDataAdapter2 = CType(objCommand2.ExecuteScalar(), OleDbDataAdapter)
         TextBox1.Text = TextBox1.Text.Replace("''", "'")
         TextBox2.Text = TextBox2.Text.Replace("''", "'")
@@ -129,12 +130,12 @@ Partial Public Class SchedaCliente
         End If
         TextBox50.Text = ComboBox5.Text
         IDLentine = ComboBox5.Text
-        Dim objCommand As OleDbCommand
-        Dim myReaderMID As OleDbDataReader
+        Dim objCommand As Common.DbCommand
+        Dim myReaderMID As Common.DbDataReader
         Dim sqlIniziale, FilterID As Object
         sqlIniziale = "SELECT * FROM LentineScheda WHERE ID=" & IDLentine & ""
         FilterID = sqlIniziale
-        objCommand = New OleDbCommand(FilterID, objConnection)
+        objCommand = NuovoComando(objConnection, FilterID)
         myReaderMID = objCommand.ExecuteReader
         '        LentineScheda ID(0),Cliente(1),Acquisto(2),Scadenza(3),ProduttoreD(4),ModelloD(5),SperaD(6),CilindroD(7),AsseD(8),
         'RBaseD(9),DiametroD(10),ProduttoreS(11),ModelloS(12),SperaS(13),CilindroS(14),AsseS (15),RBaseS  (16),DiametroS (17),Note1 (18),Note2 (19),
@@ -201,12 +202,12 @@ Partial Public Class SchedaCliente
                 If objConnection.State = ConnectionState.Closed Then
                     objConnection.Open()
                 End If
-                Dim objCommand As OleDbCommand
+                Dim objCommand As Common.DbCommand
                 Dim objDataAdapter As OleDbDataAdapter
                 Dim sqlIniziale As Object
                 sqlIniziale = "DELETE FROM LentineScheda WHERE ID=" & IDLentine & ""
 
-                objCommand = New OleDbCommand(sqlIniziale, objConnection)
+                objCommand = NuovoComando(objConnection, sqlIniziale)
                 objDataAdapter = objCommand.ExecuteScalar()
                 If objConnection.State = ConnectionState.Open Then
                     objConnection.Close()
@@ -228,21 +229,21 @@ Partial Public Class SchedaCliente
         End If
         Dim stringsql As String
         stringsql = "SELECT count(*) FROM Scadenzario WHERE LAC=?"
-        Dim objCommand = New OleDbCommand(stringsql, objConnection)
+        Dim objCommand = NuovoComando(objConnection, stringsql)
         objCommand.Parameters.AddWithValue("?", CInt(TextBox50.Text))
-        Dim myReaderMID As OleDbDataReader
+        Dim myReaderMID As Common.DbDataReader
         Dim conta1 As Integer
         myReaderMID = objCommand.ExecuteReader()
         myReaderMID.Read()
         conta1 = myReaderMID(0)
         myReaderMID.Close()
         If conta1 = 1 Then
-            Dim objCommandRegistra As OleDbCommand
+            Dim objCommandRegistra As Common.DbCommand
             Dim objDataAdapterRegistra As OleDbDataAdapter
             Dim utente As String
             utente = Principale.TextBox6.Text
             stringsql = "DELETE FROM Scadenzario WHERE LAC=?"
-            Dim objCommand2 = New OleDbCommand(stringsql, objConnection)
+            Dim objCommand2 = NuovoComando(objConnection, stringsql)
             objCommand2.Parameters.AddWithValue("?", CInt(TextBox50.Text))
             Dim objDataAdapter2 = CType(objCommand2.ExecuteScalar(), OleDbDataAdapter)
             If objConnection.State = ConnectionState.Open Then
@@ -257,8 +258,9 @@ Partial Public Class SchedaCliente
             TextBox1.Text = TextBox1.Text.Replace("'", "''")
             TextBox2.Text = TextBox2.Text.Replace("'", "''")
             TextBox3.Text = TextBox3.Text.Replace("'", "''")
-            stringsql = "INSERT INTO Operazioni (Data,Ora,Testo,Utente) VALUES ('" & Now.Date & "','" & Now.Hour & ":" & Now.Minute & "','" & "Eliminata la scadenza lentine : " & TextBox1.Text & " " & TextBox2.Text & " Del " & DateTimePicker3.Value.Date & " Ore:" & System.DateTime.Now.Hour.ToString & ":00 ','" & utente2 & "');"
-            objCommandRegistra = New OleDbCommand(stringsql, objConnection)
+            stringsql = "INSERT INTO Operazioni (Data,Ora,Testo,Utente) VALUES (?,'" & Now.Hour & ":" & Now.Minute & "','" & "Eliminata la scadenza lentine : " & TextBox1.Text & " " & TextBox2.Text & " Del " & DateTimePicker3.Value.Date & " Ore:" & System.DateTime.Now.Hour.ToString & ":00 ','" & utente2 & "');"
+            objCommandRegistra = NuovoComando(objConnection, stringsql)
+            objCommandRegistra.Parameters.AddWithValue("?", Now.Date)
             objDataAdapterRegistra = objCommandRegistra.ExecuteScalar()
             TextBox1.Text = TextBox1.Text.Replace("''", "'")
             TextBox2.Text = TextBox2.Text.Replace("''", "'")

@@ -17,9 +17,9 @@ Partial Public Class SchedaCliente
         ' Open is tried only from Closed. The connection is closed again only on the delete path.
         If objConnection.State = ConnectionState.Closed Then objConnection.Open()
         Dim strsql As String = "SELECT count(*) FROM Scadenzario WHERE VISITA=?"
-        Dim cmd As New OleDbCommand(strsql, objConnection)
+        Dim cmd = NuovoComando(objConnection, strsql)
         cmd.Parameters.AddWithValue("?", Val(TextBox42.Text))
-        Dim adp As OleDbDataReader = cmd.ExecuteReader
+        Dim adp As Common.DbDataReader = cmd.ExecuteReader
         Dim trovacliente As Integer
         adp.Read()
         trovacliente = adp(0)
@@ -27,7 +27,7 @@ Partial Public Class SchedaCliente
         If trovacliente = 1 Then
             Dim Utente As String = Principale.TextBox6.Text
             strsql = "DELETE FROM Scadenzario WHERE VISITA=?"
-            Dim cmd2 As New OleDbCommand(strsql, objConnection)
+            Dim cmd2 = NuovoComando(objConnection, strsql)
             cmd2.Parameters.AddWithValue("?", Val(TextBox42.Text))
             Dim adp2 As OleDbDataAdapter
             adp2 = cmd2.ExecuteScalar
@@ -35,10 +35,9 @@ Partial Public Class SchedaCliente
             If objConnection.State = ConnectionState.Closed Then objConnection.Open()
             Utente = Principale.TextBox6.Text
             strsql = "INSERT INTO Operazioni (Data,Ora,Testo,Utente) VALUES (?,?,?,?);"
-            Dim cmd3 As New OleDbCommand(strsql, objConnection)
-            ' Date and time are stored as text. The minute is not padded, so 9:05 is written as
-            ' "9:5".
-            cmd3.Parameters.AddWithValue("?", CStr(Now.Date))
+            Dim cmd3 = NuovoComando(objConnection, strsql)
+            ' The time is stored as text. The minute is not padded, so 9:05 is written as "9:5".
+            cmd3.Parameters.AddWithValue("?", Now.Date)
             cmd3.Parameters.AddWithValue("?", Now.Hour.ToString + ":" & Now.Minute)
             ' The "Ore" part uses the current hour with a fixed ":00", not the time from
             ' DateTimePicker3.
@@ -64,9 +63,7 @@ Partial Public Class SchedaCliente
         Principale.Audio("Click")
         ' Closing first discards any open default instance, so the form reopens fresh as an MDI
         ' child.
-        Lettere.Close()
-        Lettere.MdiParent = Principale
-        Lettere.Show()
+        Apri(Function() If(Remota, CType(zLettere, Form), Lettere))
     End Sub
 
     Private Sub RadioButton3_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton3.CheckedChanged
@@ -403,18 +400,14 @@ Partial Public Class SchedaCliente
         Principale.Audio("Click")
         ' The caller name is written before Show, so it is already set when Stampabusta loads.
         Principale.BustaCLi.Text = "SchedaCliente"
-        Stampabusta.Close()
-        Stampabusta.MdiParent = Principale
-        Stampabusta.Show()
+        Apri(Function() If(Remota, CType(zStampabusta, Form), Stampabusta))
     End Sub
 
     Private Sub Button38_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button38.Click
         Principale.Audio("Click")
         ' The caller name is written before Show, so it is already set when InsFattura loads.
         Principale.FattureINS.Text = "SchedaCliente"
-        InsFattura.Close()
-        InsFattura.MdiParent = Principale
-        InsFattura.Show()
+        Apri(Function() If(Remota, CType(zInsFattura, Form), InsFattura))
     End Sub
     Private Sub Button39_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button39.Click
         Principale.Audio("Insert")

@@ -8,8 +8,8 @@ Partial Public Class SchedaCliente
     Private Sub salvaLiquido()
 
         Dim SQLz As String
-        Dim comando As System.Data.OleDb.OleDbCommand
-        Dim reader As System.Data.OleDb.OleDbDataReader
+        Dim comando As Common.DbCommand
+        Dim reader As Common.DbDataReader
         Dim Count As Integer
         Dim qCliente As String = "Liquido"
 
@@ -40,7 +40,7 @@ Partial Public Class SchedaCliente
         ' OleDb ignores parameter names and binds each ? by position. The AddWithValue calls must
         ' follow the order of the ? marks in the SQL text, here CampoA1 and then CODICE.
         SQLz = "SELECT Count(*) FROM Table09 WHERE CampoA1=? AND CODICE=?"
-        comando = New System.Data.OleDb.OleDbCommand(SQLz, objConnection)
+        comando = NuovoComando(objConnection, SQLz)
         comando.Parameters.AddWithValue("@CampoA1", ID.ToString)
         comando.Parameters.AddWithValue("@CODICE", qCliente)
         reader = comando.ExecuteReader
@@ -54,7 +54,7 @@ Partial Public Class SchedaCliente
         If Count > 0 Then
             '**********UPDATE
             SQLz = "UPDATE Table09 SET CampoA2=?,CampoA3=? WHERE CampoA1=? AND CODICE=?"
-            Dim comando3 As New OleDb.OleDbCommand(SQLz, objConnection)
+            Dim comando3 = NuovoComando(objConnection, SQLz)
             comando3.Parameters.AddWithValue("@CampoA2", TextBox74.Text)
             comando3.Parameters.AddWithValue("@CampoA3", TextBox75.Text)
             comando3.Parameters.AddWithValue("@CampoA1", ID.ToString)
@@ -65,7 +65,7 @@ Partial Public Class SchedaCliente
             SQLz = "INSERT INTO Table09 (CODICE,CampoA1,CampoA2,CampoA3)"
             SQLz = SQLz & " VALUES "
             SQLz = SQLz & "(?,?,?,?)"
-            Dim comando7 As New OleDb.OleDbCommand(SQLz, objConnection)
+            Dim comando7 = NuovoComando(objConnection, SQLz)
             comando7.Parameters.AddWithValue("@CODICE", qCliente)
             comando7.Parameters.AddWithValue("@CampoA1", ID.ToString)
             comando7.Parameters.AddWithValue("@CampoA2", TextBox74.Text)
@@ -87,9 +87,8 @@ Partial Public Class SchedaCliente
         ' runs.
         testoOpe = Principale.TextBox6.Text
         SQLz = "INSERT INTO Operazioni (Data,Ora,Testo,Utente) VALUES (?,?,?,?);"
-        Dim comando9 As New OleDb.OleDbCommand(SQLz, objConnection)
-        ' The date is stored as text in the current culture's short date format.
-        comando9.Parameters.AddWithValue("@Data", CStr(Now.Date))
+        Dim comando9 = NuovoComando(objConnection, SQLz)
+        comando9.Parameters.AddWithValue("@Data", Now.Date)
         ' Hour and minute are not zero-padded, so 9:05 is stored as "9:5".
         comando9.Parameters.AddWithValue("@Ora", Now.Hour & ":" & Now.Minute)
         comando9.Parameters.AddWithValue("@Testo", "Modificati i dati Liquido LAC del Cliente: " & Me.TextBox1.Text & " " & Me.TextBox2.Text)
@@ -436,12 +435,12 @@ Partial Public Class SchedaCliente
 
         Dim Count As Integer
         Dim sString As String
-        Dim comando As System.Data.OleDb.OleDbCommand
-        Dim reader As System.Data.OleDb.OleDbDataReader
+        Dim comando As Common.DbCommand
+        Dim reader As Common.DbDataReader
 
         ' Counting first keeps the not-found case away from reading an empty result.
         sString = "SELECT count(*) FROM Merce WHERE CODBAR=? AND (Campo10='LAC' OR Campo10='LENTE')"
-        comando = New System.Data.OleDb.OleDbCommand(sString, objConnection)
+        comando = NuovoComando(objConnection, sString)
         comando.Parameters.AddWithValue("@CODBAR", TextBox88.Text)
         reader = comando.ExecuteReader
         reader.Read()
@@ -453,9 +452,9 @@ Partial Public Class SchedaCliente
             ' Merce changes which values land in which box. When several rows share the barcode,
             ' only the first one returned is used.
             sString = "SELECT * FROM Merce WHERE CODBAR=? AND (Campo10='LAC' OR Campo10='LENTE')"
-            Dim comando3 As New System.Data.OleDb.OleDbCommand(sString, objConnection)
+            Dim comando3 = NuovoComando(objConnection, sString)
             comando3.Parameters.AddWithValue("@CODBAR", TextBox88.Text)
-            Dim reader3 As System.Data.OleDb.OleDbDataReader = comando3.ExecuteReader()
+            Dim reader3 As Common.DbDataReader = comando3.ExecuteReader()
             reader3.Read()
             TextBox71.Text = reader3.Item(3).ToString
             TextBox72.Text = reader3.Item(17).ToString
@@ -498,11 +497,11 @@ errore:
 
         Dim Count As Integer
         Dim sString As String
-        Dim comando As System.Data.OleDb.OleDbCommand
-        Dim reader As System.Data.OleDb.OleDbDataReader
+        Dim comando As Common.DbCommand
+        Dim reader As Common.DbDataReader
 
         sString = "SELECT count(*) FROM Merce WHERE CODBAR=? AND (Campo10='LAC' OR Campo10='LENTE')"
-        comando = New System.Data.OleDb.OleDbCommand(sString, objConnection)
+        comando = NuovoComando(objConnection, sString)
         comando.Parameters.AddWithValue("@CODBAR", TextBox87.Text)
         reader = comando.ExecuteReader
         reader.Read()
@@ -513,9 +512,9 @@ errore:
             ' Column positions match riempiLACDdamerce. A change to Merce's column order has to be
             ' applied to both subs.
             sString = "SELECT * FROM Merce WHERE CODBAR=? AND (Campo10='LAC' OR Campo10='LENTE')"
-            Dim comando3 As New System.Data.OleDb.OleDbCommand(sString, objConnection)
+            Dim comando3 = NuovoComando(objConnection, sString)
             comando3.Parameters.AddWithValue("@CODBAR", TextBox87.Text)
-            Dim reader3 As System.Data.OleDb.OleDbDataReader = comando3.ExecuteReader()
+            Dim reader3 As Common.DbDataReader = comando3.ExecuteReader()
             reader3.Read()
             TextBox60.Text = reader3.Item(3).ToString
             TextBox61.Text = reader3.Item(17).ToString
@@ -550,9 +549,9 @@ errore:
     Private Sub riempiSOLUZIONEdamerce()
         On Error GoTo errore
         If objConnection.State = ConnectionState.Closed Then objConnection.Open()
-        Dim comando As New System.Data.OleDb.OleDbCommand("SELECT * FROM Merce WHERE CODBAR=?", objConnection)
+        Dim comando = NuovoComando(objConnection, "SELECT * FROM Merce WHERE CODBAR=?")
         comando.Parameters.AddWithValue("@CODBAR", TextBox84.Text)
-        Dim reader As System.Data.OleDb.OleDbDataReader = comando.ExecuteReader()
+        Dim reader As Common.DbDataReader = comando.ExecuteReader()
         If reader.Read() Then
             TextBox74.Text = reader.Item(3).ToString
             TextBox75.Text = reader.Item(5).ToString

@@ -6,7 +6,7 @@ Partial Public Class SchedaCliente
     Inherits System.Windows.Forms.Form
 #Region "Stampa"
     Private Sub PrintDocument3_PrintPage(sender As Object, e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument3.PrintPage
-        Dim comando As New OleDbCommand
+        Dim comando = objConnection.CreateCommand()
         Dim query As String = ""
         ' objConnection is shared across the form, so it is opened only when closed.
         If objConnection.State = ConnectionState.Closed Then
@@ -27,11 +27,11 @@ Partial Public Class SchedaCliente
         fontB = New System.Drawing.Font("Arial", 9, FontStyle.Bold)
         Font10 = New System.Drawing.Font("Arial", 10)
 
-        Dim comm6 As OleDbCommand
+        Dim comm6 As Common.DbCommand
         TSQL = "Select * FROM DatiFatture"
 
-        comm6 = New OleDbCommand(TSQL, objConnection)
-        Dim leggi6 As OleDbDataReader
+        comm6 = NuovoComando(objConnection, TSQL)
+        Dim leggi6 As Common.DbDataReader
         leggi6 = comm6.ExecuteReader
         leggi6.Read()
 
@@ -168,11 +168,11 @@ Partial Public Class SchedaCliente
         End If
 
         TSQL = "SELECT * FROM Table09 WHERE Codice='Liquido' AND CampoA1=?"
-        Dim Comando1 As New OleDbCommand(TSQL, objConnection)
+        Dim Comando1 = NuovoComando(objConnection, TSQL)
         ' OLE DB binds "?" parameters by position, not by name. Every product query filters on
         ' TextBox35's text as CampoA1.
         Comando1.Parameters.AddWithValue("?", TextBox35.Text)
-        Dim Leggi1 As OleDbDataReader
+        Dim Leggi1 As Common.DbDataReader
         Leggi1 = Comando1.ExecuteReader
 
 
@@ -209,9 +209,9 @@ Partial Public Class SchedaCliente
 
 
         TSQL = "SELECT * FROM Table09 WHERE Codice='SOLUZIONE DISINFETTANTE' AND CampoA1=?"
-        Dim Comando7 As New OleDbCommand(TSQL, objConnection)
+        Dim Comando7 = NuovoComando(objConnection, TSQL)
         Comando7.Parameters.AddWithValue("?", TextBox35.Text)
-        Dim Leggi7 As OleDbDataReader
+        Dim Leggi7 As Common.DbDataReader
         Leggi7 = Comando7.ExecuteReader
 
 
@@ -239,9 +239,9 @@ Partial Public Class SchedaCliente
         Leggi7.Close()
 
         TSQL = "SELECT * FROM Table09 WHERE Codice='LIQUIDO CONSERVAZIONE' AND CampoA1=?"
-        Dim Comando5 As New OleDbCommand(TSQL, objConnection)
+        Dim Comando5 = NuovoComando(objConnection, TSQL)
         Comando5.Parameters.AddWithValue("?", TextBox35.Text)
-        Dim Leggi5 As OleDbDataReader
+        Dim Leggi5 As Common.DbDataReader
         Leggi5 = Comando5.ExecuteReader
 
 
@@ -269,9 +269,9 @@ Partial Public Class SchedaCliente
         Leggi5.Close()
 
         TSQL = "SELECT * FROM Table09 WHERE Codice='LIQUIDO DETERGENTE' AND CampoA1=?"
-        Dim Comando2 As New OleDbCommand(TSQL, objConnection)
+        Dim Comando2 = NuovoComando(objConnection, TSQL)
         Comando2.Parameters.AddWithValue("?", TextBox35.Text)
-        Dim Leggi2 As OleDbDataReader
+        Dim Leggi2 As Common.DbDataReader
         Leggi2 = Comando2.ExecuteReader
 
 
@@ -300,9 +300,9 @@ Partial Public Class SchedaCliente
 
 
         TSQL = "SELECT * FROM Table09 WHERE Codice='LIQUIDO RISCIACQUANTE' AND CampoA1=?"
-        Dim Comando4 As New OleDbCommand(TSQL, objConnection)
+        Dim Comando4 = NuovoComando(objConnection, TSQL)
         Comando4.Parameters.AddWithValue("?", TextBox35.Text)
-        Dim Leggi4 As OleDbDataReader
+        Dim Leggi4 As Common.DbDataReader
         Leggi4 = Comando4.ExecuteReader
 
 
@@ -330,9 +330,9 @@ Partial Public Class SchedaCliente
         Leggi4.Close()
 
         TSQL = "SELECT * FROM Table09 WHERE Codice='LACRIME ARTIFICIALI' AND CampoA1=?"
-        Dim Comando6 As New OleDbCommand(TSQL, objConnection)
+        Dim Comando6 = NuovoComando(objConnection, TSQL)
         Comando6.Parameters.AddWithValue("?", TextBox35.Text)
-        Dim LeggiLacrime As OleDbDataReader
+        Dim LeggiLacrime As Common.DbDataReader
         LeggiLacrime = Comando6.ExecuteReader
 
 
@@ -360,9 +360,9 @@ Partial Public Class SchedaCliente
         LeggiLacrime.Close()
 
         TSQL = "SELECT * FROM Table09 WHERE Codice='ENZIMI' AND CampoA1=?"
-        Dim Comando8 As New OleDbCommand(TSQL, objConnection)
+        Dim Comando8 = NuovoComando(objConnection, TSQL)
         Comando8.Parameters.AddWithValue("?", TextBox35.Text)
-        Dim Leggi8 As OleDbDataReader
+        Dim Leggi8 As Common.DbDataReader
         Leggi8 = Comando8.ExecuteReader
 
 
@@ -455,7 +455,7 @@ Partial Public Class SchedaCliente
             ' The table name is built from Lato: "D" targets LentiOcchialiDX and any other value
             ' targets LentiOcchialiSX. It must agree with the ID chosen above.
             Dim testo As String = "DELETE FROM  LentiOcchiali" & Lato & "X WHERE ID=" & IDL & ""
-            Dim comando As New OleDbCommand(testo, objConnection)
+            Dim comando = NuovoComando(objConnection, testo)
             Dim adattatore As OleDbDataAdapter = comando.ExecuteScalar
             ' This message appears only when the delete does not throw. A failure is swallowed and
             ' the lists are reloaded anyway.
@@ -555,8 +555,8 @@ Partial Public Class SchedaCliente
         Try
             ' The IDs are sorted in descending order, so the first row holds the highest ID.
             Dim testo As String = "SELECT ID FROM  Anagrafica Order By ID Desc"
-            Dim comando As New OleDbCommand(testo, objConnection)
-            Dim leggi As OleDbDataReader = comando.ExecuteReader
+            Dim comando = NuovoComando(objConnection, testo)
+            Dim leggi As Common.DbDataReader = comando.ExecuteReader
             leggi.Read()
             val = leggi(0)
             leggi.Close()
@@ -588,16 +588,10 @@ Partial Public Class SchedaCliente
         Elenco.Items.Clear()
         Elenco.Text = ""
         If TextBox46.Text <> "" Then
-            If objConnection.State = ConnectionState.Closed Then objConnection.Open()
-            Dim Comando As New OleDbCommand("SELECT ID,Data FROM LentiOcchiali" & Lato & "X WHERE Occhiale=? ORDER BY Data,ID", objConnection)
-            Comando.Parameters.AddWithValue("?", TextBox46.Text)
-            Dim Lettore As OleDbDataReader = Comando.ExecuteReader()
-            While Lettore.Read()
-                Elenco.Items.Add(CDate(Lettore(1)).ToString("dd-MM-yyyy") & " #" & Lettore(0))
-                If Lettore(0).ToString = Scelta Then Elenco.SelectedIndex = Elenco.Items.Count - 1
-            End While
-            Lettore.Close()
-            If objConnection.State = ConnectionState.Open Then objConnection.Close()
+            For Each Lente As DataRow In LeggiRighe(objConnection, "SELECT ID,Data FROM LentiOcchiali" & Lato & "X WHERE Occhiale=? ORDER BY Data,ID", TextBox46.Text).Rows
+                Elenco.Items.Add(CDate(Lente(1)).ToString("dd-MM-yyyy") & " #" & Lente(0))
+                If Lente(0).ToString = Scelta Then Elenco.SelectedIndex = Elenco.Items.Count - 1
+            Next
         End If
         If Elenco.SelectedIndex < 0 And Elenco.Items.Count > 0 Then Elenco.SelectedIndex = Elenco.Items.Count - 1
     End Sub
@@ -619,9 +613,9 @@ Partial Public Class SchedaCliente
             Numero.Text = Elenco.Text.Substring(Elenco.Text.LastIndexOf("#") + 1)
             If Lato = "D" Then IDlenteDX = Numero.Text Else IDlenteSX = Numero.Text
             If objConnection.State = ConnectionState.Closed Then objConnection.Open()
-            Dim Comando As New OleDbCommand("SELECT Data,Note1,Note2,Note3,Note4 FROM LentiOcchiali" & Lato & "X WHERE ID=?", objConnection)
+            Dim Comando = NuovoComando(objConnection, "SELECT Data,Note1,Note2,Note3,Note4 FROM LentiOcchiali" & Lato & "X WHERE ID=?")
             Comando.Parameters.AddWithValue("?", Numero.Text)
-            Dim Lettore As OleDbDataReader = Comando.ExecuteReader()
+            Dim Lettore As Common.DbDataReader = Comando.ExecuteReader()
             Lettore.Read()
             Nota.Text = Lettore(1).ToString & Lettore(2).ToString & Lettore(3).ToString & Lettore(4).ToString
             Dim Data As Date = Lettore(0)

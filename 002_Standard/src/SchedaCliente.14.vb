@@ -73,7 +73,7 @@ Partial Public Class SchedaCliente
     Private Sub PrintDocument4_PrintPage(sender As System.Object, e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument4.PrintPage
         Dim fnt As New Font("Arial", 10)
         Dim TotaleForme As Integer
-        Dim CMDccc As New OleDb.OleDbCommand
+        Dim CMDccc = objConnection.CreateCommand()
         Dim AccePMSU, Sql0, Sql1, Sql, ImgLogo, Stringa, PercorsoFoto, Accetta As String
         AccePMSU = ""
         ' The connection is closed at the end of each page, so each page has to reopen it.
@@ -89,8 +89,8 @@ Partial Public Class SchedaCliente
             Dim Ft2 As New Font("Arial", 9, FontStyle.Bold)
 
             Sql = "Select * FROM DatiFatture"
-            Dim MyCommand As New OleDb.OleDbCommand(Sql, objConnection)
-            Dim Dr As OleDb.OleDbDataReader = MyCommand.ExecuteReader
+            Dim MyCommand = NuovoComando(objConnection, Sql)
+            Dim Dr As Common.DbDataReader = MyCommand.ExecuteReader
 
             ' Only the first DatiFatture row is used for the shop header.
             Dr.Read()
@@ -131,19 +131,15 @@ Partial Public Class SchedaCliente
             e.Graphics.DrawString("Egr. Sig. " & TextBox2.Text & " " & TextBox1.Text, fnt, Brushes.Black, 60, 210)
             'CONTROLLO TRATTAMENTO
             Sql = "SELECT Count(*) FROM Privacy WHERE Cliente=" & ID & ""
-            Dim MyCommand7 As New OleDb.OleDbCommand(Sql, objConnection)
-            Dim Dr7 As OleDb.OleDbDataReader = MyCommand7.ExecuteReader
+            Dim MyCommand7 = NuovoComando(objConnection, Sql)
+            Dim Dr7 As Common.DbDataReader = MyCommand7.ExecuteReader
             Dr7.Read()
             TotaleForme = Dr7.Item(0)
             Dr7.Close()
 
             'FIRMA FACILE
-            Sql = "SELECT * FROM FirmaFacile WHERE IDCliente=" & ID & " AND DataScadenza>=#" & Date.Today & "# Order By ID Desc"
-            Dim MyCommand8 As New OleDb.OleDbCommand(Sql, objConnection)
-            Dim Dr8 As OleDb.OleDbDataReader = MyCommand8.ExecuteReader
-            Dr8.Read()
+            Dim Dr8 As DataRow = LeggiRighe(ConnessioneAccess(), "SELECT * FROM FirmaFacile WHERE IDCliente=@p0 AND DataScadenza>=@p1 Order By ID Desc", ID, Date.Today).Rows(0)
             e.Graphics.DrawImage(Conevtritore64Img(Dr8.Item(3)), 450, 520, 300, 100)
-            Dr8.Close()
 
 
             ' With no Privacy record, today's date is printed without leading zeros, e.g.
@@ -153,8 +149,8 @@ Partial Public Class SchedaCliente
                 e.Graphics.DrawString(AccePMSU & " " & Date.Today.Day & "/" & Date.Today.Month & "/" & Date.Today.Year, fnt, Brushes.Black, 60, 550)
             Else
                 Sql = "SELECT Data FROM Privacy WHERE Cliente=" & ID & ""
-                Dim MyCommand9 As New OleDb.OleDbCommand(Sql, objConnection)
-                Dim Dr9 As OleDb.OleDbDataReader = MyCommand9.ExecuteReader
+                Dim MyCommand9 = NuovoComando(objConnection, Sql)
+                Dim Dr9 As Common.DbDataReader = MyCommand9.ExecuteReader
                 Dr9.Read()
                 e.Graphics.DrawString(AccePMSU & " " & Dr9.Item(0).ToString.Substring(0, 10), fnt, Brushes.Black, 60, 550)
                 Dr9.Close()
@@ -169,14 +165,10 @@ Partial Public Class SchedaCliente
             If objConnection.State = ConnectionState.Closed Then objConnection.Open()
 
             'FIRMA FACILE
-            Sql = "SELECT * FROM FirmaFacile WHERE IDCliente=" & ID & " AND DataScadenza>=#" & Date.Today & "# Order By ID Desc"
-            Dim MyCommand3 As New OleDb.OleDbCommand(Sql, objConnection)
-            Dim Dr3 As OleDb.OleDbDataReader = MyCommand3.ExecuteReader
-            Dr3.Read()
+            Dim Dr3 As DataRow = LeggiRighe(ConnessioneAccess(), "SELECT * FROM FirmaFacile WHERE IDCliente=@p0 AND DataScadenza>=@p1 Order By ID Desc", ID, Date.Today).Rows(0)
 
             e.Graphics.DrawImage(Conevtritore64Img(Dr3.Item(4)), 200, 100, 400, 400)   'FRONTE
             e.Graphics.DrawImage(Conevtritore64Img(Dr3.Item(5)), 200, 600, 400, 400)   'RETRO
-            Dr3.Close()
 
             If objConnection.State = ConnectionState.Open Then objConnection.Close()
 

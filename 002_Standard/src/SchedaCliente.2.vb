@@ -57,8 +57,9 @@ Partial Public Class SchedaCliente
         ' When chiusura is not 0, the customer list is not reopened and the close proceeds without
         ' it.
         If chiusura = 0 Then
-            AnagraficaClienti.MdiParent = Principale
-            AnagraficaClienti.Show()
+            Dim Registro As Form = If(Remota, CType(zAnagraficaClienti, Form), AnagraficaClienti)
+            Registro.MdiParent = Principale
+            Registro.Show()
         End If
         ' From here to the end, any error raised while closing these forms or touching Scadenzario
         ' is ignored and execution moves on to the next line.
@@ -88,14 +89,16 @@ Partial Public Class SchedaCliente
     ''' </summary>
     Private Sub SchedaCliente_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         Principale.Audio("Open")
+        Aperta = Me
 
         ' If the code matches none of the cases, ID keeps whatever value it already had.
         Select Case Principale.TextSchedaCli.Text
             Case "1"
                 ' The ID is read from the current row before AnagraficaClienti is closed, because
                 ' the grid is gone once the form closes. It throws if the grid has no current row.
-                ID = AnagraficaClienti.DataGridView1.Item(0, AnagraficaClienti.DataGridView1.CurrentRow.Index).Value
-                AnagraficaClienti.Close()
+                Dim Registro As Form = If(Remota, CType(zAnagraficaClienti, Form), AnagraficaClienti)
+                ID = IDScelto(Registro)
+                Registro.Close()
             Case "2"
                 ID = Scadenzario.TextBox10.Text
             Case "3"
@@ -105,7 +108,7 @@ Partial Public Class SchedaCliente
             Case "5"
                 ID = ScadenzarioG.TextBox10.Text
             Case "6"
-                ID = RubricaTelefonica.DataGridView4.Item(0, RubricaTelefonica.DataGridView4.CurrentRow.Index).Value
+                ID = IDScelto(If(Remota, CType(zRubricaTelefonica, Form), RubricaTelefonica), "DataGridView4")
 
         End Select
         Dim r, c As Integer

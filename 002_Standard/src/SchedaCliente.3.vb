@@ -116,11 +116,11 @@ Partial Public Class SchedaCliente
             objConnection.Open()
         End If
         Dim query = "SELECT * FROM Anagrafica WHERE ID=?"
-        Dim objCommand As New OleDbCommand(query, objConnection)
+        Dim objCommand = NuovoComando(objConnection, query)
         objCommand.Parameters.AddWithValue("?", ID)
         ' The columns are read by position, so this depends on the column order of Anagrafica
         ' returned by SELECT *.
-        Dim objReader As OleDbDataReader = objCommand.ExecuteReader()
+        Dim objReader As Common.DbDataReader = objCommand.ExecuteReader()
         objReader.Read()
         TextBox35.Text = objReader.Item(0)
         TextBox1.Text = objReader.Item(2).ToString
@@ -156,18 +156,18 @@ Partial Public Class SchedaCliente
         objReader.Close()
 
         query = "SELECT count(*) FROM TessereFidelity WHERE IDCliente=?"
-        Dim objCommand2 As New OleDbCommand(query, objConnection)
+        Dim objCommand2 = NuovoComando(objConnection, query)
         objCommand2.Parameters.AddWithValue("?", ID.ToString)
-        Dim objReader2 As OleDbDataReader = objCommand2.ExecuteReader()
+        Dim objReader2 As Common.DbDataReader = objCommand2.ExecuteReader()
         objReader2.Read()
         Dim conta As Object = objReader2.Item(0)
         objReader2.Close()
 
         If conta > 0 Then
             query = "SELECT Codice FROM TessereFidelity WHERE IDCliente=?"
-            Dim objCommand1 As New OleDbCommand(query, objConnection)
+            Dim objCommand1 = NuovoComando(objConnection, query)
             objCommand1.Parameters.AddWithValue("?", ID.ToString)
-            Dim objReader1 As OleDbDataReader = objCommand1.ExecuteReader()
+            Dim objReader1 As Common.DbDataReader = objCommand1.ExecuteReader()
             objReader1.Read()
             TextBox49.Text = objReader1.Item(0).ToString
             objReader1.Close()
@@ -268,9 +268,9 @@ Partial Public Class SchedaCliente
             objConnection.Open()
         End If
         Dim query = "SELECT count(*) FROM Visite WHERE Cliente=?"
-        Dim objCommand As New OleDbCommand(query, objConnection)
+        Dim objCommand = NuovoComando(objConnection, query)
         objCommand.Parameters.AddWithValue("?", ID)
-        Dim objReader As OleDbDataReader = objCommand.ExecuteReader()
+        Dim objReader As Common.DbDataReader = objCommand.ExecuteReader()
         objReader.Read()
         Dim Conta As Integer = objReader.Item(0)
         objReader.Close()
@@ -281,17 +281,17 @@ Partial Public Class SchedaCliente
         If Conta > 0 Then
             Dim statement2 As String
             statement2 = "SELECT ID,Data FROM Visite WHERE Cliente=? ORDER BY Data DESC, ora DESC"
-            Dim cmd2 As OleDbCommand = New OleDbCommand(statement2, objConnection)
+            Dim cmd2 As Common.DbCommand = NuovoComando(objConnection, statement2)
             cmd2.Parameters.AddWithValue("?", ID)
-            Dim rdr2 As OleDbDataReader = cmd2.ExecuteReader
+            Dim rdr2 As Common.DbDataReader = cmd2.ExecuteReader
             ComboBox2.Items.Clear()
             ' Reads exactly the counted number of rows, newest visit first, by date and then time.
             For num = 0 To Conta - 1
                 rdr2.Read()
                 ComboBox2.Items.Add("N°(" & rdr2.Item(0) & ")")
             Next
-            ComboBox2.SelectedIndex = ComboBox2.SelectionStart
             rdr2.Close()
+            ComboBox2.SelectedIndex = ComboBox2.SelectionStart
         Else
             ' With no visits, Button18 stays disabled.
             Button18.Enabled = False
@@ -492,13 +492,12 @@ Partial Public Class SchedaCliente
         End If
 
         Dim statement2 As String
-        ' The date literal between # is month/day/year, the order Access SQL expects whatever the
-        ' regional settings.
         statement2 = "INSERT INTO TessereFidelity (Codice,IDCliente,DataIN,note1,note2,note3,note4) VALUES " _
-        & "(?,?,#" & Date.Today.Month & "/" & Date.Today.Day & "/" & Date.Today.Year & "#,'','','','')"
-        Dim cmd As OleDbCommand = New OleDbCommand(statement2, objConnection)
+        & "(?,?,?,'','','','')"
+        Dim cmd As Common.DbCommand = NuovoComando(objConnection, statement2)
         cmd.Parameters.AddWithValue("?", TextBox49.Text)
         cmd.Parameters.AddWithValue("?", ID.ToString)
+        cmd.Parameters.AddWithValue("?", Date.Today)
         Dim adp As OleDbDataAdapter = cmd.ExecuteScalar
 
         If objConnection.State = ConnectionState.Open Then
@@ -516,7 +515,7 @@ Partial Public Class SchedaCliente
         Dim i As Integer = 0
         Dim LT As Integer
 
-        Dim cmd2 As OleDbCommand
+        Dim cmd2 As Common.DbCommand
         Dim adp2 As OleDbDataAdapter
         Dim statement2 As String
 
@@ -540,20 +539,18 @@ Partial Public Class SchedaCliente
             objConnection.Open()
         End If
 
-        ' The birth date goes into the statement as month/day/year text and not as a parameter.
-        Dim datanasci As String = "" & DateTimePicker1.Value.Date.Month & "/" & DateTimePicker1.Value.Date.Day & "/" & DateTimePicker1.Value.Date.Year & ""
-
-        statement2 = "UPDATE Anagrafica SET Cognome=?,Nome=?,DomCitta=?,DataNascita='" & datanasci _
-            & "',Tel2=?,Cell1=?,CodiceFiscale=?,Piva=?" _
+        statement2 = "UPDATE Anagrafica SET Cognome=?,Nome=?,DomCitta=?,DataNascita=?" _
+            & ",Tel2=?,Cell1=?,CodiceFiscale=?,Piva=?" _
             & ",Nota1=?,Nota2=?,Nota3=?,Nota4=?,Mail1=?,DomVia=?" _
             & ",DomN=? WHERE ID=?"
 
         ' OLE DB parameters are positional, so each AddWithValue must follow the order of the ?
         ' marks, ending with ID for the WHERE.
-        cmd2 = New OleDbCommand(statement2, objConnection)
+        cmd2 = NuovoComando(objConnection, statement2)
         cmd2.Parameters.AddWithValue("?", TextBox1.Text)
         cmd2.Parameters.AddWithValue("?", TextBox2.Text)
         cmd2.Parameters.AddWithValue("?", TextBox3.Text)
+        cmd2.Parameters.AddWithValue("?", DateTimePicker1.Value.Date)
         cmd2.Parameters.AddWithValue("?", TextBox5.Text)
         cmd2.Parameters.AddWithValue("?", TextBox6.Text)
         cmd2.Parameters.AddWithValue("?", TextBox7.Text)
@@ -580,8 +577,10 @@ Partial Public Class SchedaCliente
         testotabindagine = Principale.TextBox6.Text
 
         ' Logs the change with the name just saved and the user shown on the main form.
-        statement2 = "INSERT INTO Operazioni (Data,Ora,Testo,Utente) VALUES ('" & Now.Date & "','" & Now.Hour & ":" & Now.Minute & "',?,?);"
-        cmd2 = New OleDbCommand(statement2, objConnection)
+        statement2 = "INSERT INTO Operazioni (Data,Ora,Testo,Utente) VALUES (?,?,?,?);"
+        cmd2 = NuovoComando(objConnection, statement2)
+        cmd2.Parameters.AddWithValue("?", Now.Date)
+        cmd2.Parameters.AddWithValue("?", Now.Hour & ":" & Now.Minute)
         cmd2.Parameters.AddWithValue("?", "Modificati, da scheda, i dati del Cliente: " & TextBox1.Text & " " & TextBox2.Text)
         cmd2.Parameters.AddWithValue("?", testotabindagine)
         adp2 = cmd2.ExecuteScalar
@@ -602,9 +601,9 @@ Partial Public Class SchedaCliente
     ''' </summary>
     Private Sub riempiocchiali()
         If objConnection.State = ConnectionState.Closed Then objConnection.Open()
-        Dim Comando As New OleDbCommand("SELECT ID,Data FROM Occhiali WHERE Cliente=? ORDER BY Data,ID", objConnection)
+        Dim Comando = NuovoComando(objConnection, "SELECT ID,Data FROM Occhiali WHERE Cliente=? ORDER BY Data,ID")
         Comando.Parameters.AddWithValue("?", ID)
-        Dim Lettore As OleDbDataReader = Comando.ExecuteReader()
+        Dim Lettore As Common.DbDataReader = Comando.ExecuteReader()
         Dim Elenco As New List(Of Integer)
         ComboBox1.Items.Clear()
         While Lettore.Read()
@@ -647,9 +646,9 @@ Partial Public Class SchedaCliente
     Private Sub ComboBox1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox1.SelectedIndexChanged
         If ComboBox1.SelectedIndex < 0 Then Exit Sub
         If objConnection.State = ConnectionState.Closed Then objConnection.Open()
-        Dim Comando As New OleDbCommand("SELECT * FROM Occhiali WHERE ID=?", objConnection)
+        Dim Comando = NuovoComando(objConnection, "SELECT * FROM Occhiali WHERE ID=?")
         Comando.Parameters.AddWithValue("?", IDocchiale(ComboBox1.SelectedIndex))
-        Dim Lettore As OleDbDataReader = Comando.ExecuteReader()
+        Dim Lettore As Common.DbDataReader = Comando.ExecuteReader()
         Lettore.Read()
         Dim Montatura As Object = Lettore(2)
         CaricoOcchialiDaScheda = 1
@@ -658,7 +657,7 @@ Partial Public Class SchedaCliente
         CheckBox23.Checked = Lettore(9).ToString = "SI"
         Dim Data As Date = Lettore(3)
         Lettore.Close()
-        Comando = New OleDbCommand("SELECT Fornitore,Linea,Modello,Calibro,Ponte,Colore,Asta,CodBar FROM Montature WHERE ID=?", objConnection)
+        Comando = NuovoComando(objConnection, "SELECT Fornitore,Linea,Modello,Calibro,Ponte,Colore,Asta,CodBar FROM Montature WHERE ID=?")
         Comando.Parameters.AddWithValue("?", Montatura)
         Lettore = Comando.ExecuteReader()
         Lettore.Read()
@@ -701,33 +700,21 @@ Partial Public Class SchedaCliente
         Dim Montatura() As Object = {TextBox11.Text, TextBox12.Text, TextBox13.Text, TextBox14.Text, TextBox15.Text, TextBox16.Text, TextBox17.Text, TextBox19.Text}
         Dim Occhiale() As Object = {DateTimePicker6.Value.Date, Note(0), Note(1), Note(2), Note(3), If(CheckBox23.Checked, "SI", "NO")}
         Dim Salvato As Integer
-        If objConnection.State = ConnectionState.Closed Then objConnection.Open()
         If nuovoocchiale = 1 Or TextBox46.Text = "" Then
-            Parametri(New OleDbCommand("INSERT INTO Montature (Fornitore,Linea,Modello,Calibro,Ponte,Colore,Asta,CodBar) VALUES (?,?,?,?,?,?,?,?)", objConnection), Montatura).ExecuteNonQuery()
-            Dim IDMontatura As Integer = New OleDbCommand("SELECT MAX(ID) FROM Montature", objConnection).ExecuteScalar()
-            Dim Comando As OleDbCommand = Parametri(New OleDbCommand("INSERT INTO Occhiali (Data,Note1,Note2,Note3,Note4,VENDUTO,Cliente,Montatura,ora) VALUES (?,?,?,?,?,?,?,?,?)", objConnection), Occhiale)
-            Parametri(Comando, {ID, IDMontatura, Format(Now, "HH:mm")}).ExecuteNonQuery()
-            Salvato = New OleDbCommand("SELECT MAX(ID) FROM Occhiali", objConnection).ExecuteScalar()
+            NuovoComando(objConnection, "INSERT INTO Montature (Fornitore,Linea,Modello,Calibro,Ponte,Colore,Asta,CodBar) VALUES (?,?,?,?,?,?,?,?)", Montatura).ExecuteNonQuery()
+            Dim IDMontatura As Integer = NuovoComando(objConnection, "SELECT MAX(ID) FROM Montature").ExecuteScalar()
+            NuovoComando(objConnection, "INSERT INTO Occhiali (Data,Note1,Note2,Note3,Note4,VENDUTO,Cliente,Montatura,ora) VALUES (?,?,?,?,?,?,?,?,?)", Occhiale.Concat({ID, IDMontatura, Format(Now, "HH:mm")}).ToArray()).ExecuteNonQuery()
+            Salvato = NuovoComando(objConnection, "SELECT MAX(ID) FROM Occhiali").ExecuteScalar()
         Else
             Salvato = TextBox46.Text
-            Dim Comando As OleDbCommand = Parametri(New OleDbCommand("UPDATE Montature SET Fornitore=?,Linea=?,Modello=?,Calibro=?,Ponte=?,Colore=?,Asta=?,CodBar=? WHERE ID IN (SELECT Montatura FROM Occhiali WHERE ID=?)", objConnection), Montatura)
-            Parametri(Comando, {Salvato}).ExecuteNonQuery()
-            Parametri(Parametri(New OleDbCommand("UPDATE Occhiali SET Data=?,Note1=?,Note2=?,Note3=?,Note4=?,VENDUTO=? WHERE ID=?", objConnection), Occhiale), {Salvato}).ExecuteNonQuery()
+            NuovoComando(objConnection, "UPDATE Montature SET Fornitore=?,Linea=?,Modello=?,Calibro=?,Ponte=?,Colore=?,Asta=?,CodBar=? WHERE ID IN (SELECT Montatura FROM Occhiali WHERE ID=?)", Montatura.Concat({Salvato}).ToArray()).ExecuteNonQuery()
+            NuovoComando(objConnection, "UPDATE Occhiali SET Data=?,Note1=?,Note2=?,Note3=?,Note4=?,VENDUTO=? WHERE ID=?", Occhiale.Concat({Salvato}).ToArray()).ExecuteNonQuery()
         End If
-        Parametri(New OleDbCommand("INSERT INTO Operazioni (Data,Ora,Testo,Utente) VALUES (?,?,?,?)", objConnection), {CStr(Now.Date), Now.Hour & ":" & Now.Minute, "Salvati gli occhiali del " & DateTimePicker6.Value.Date & " del Cliente: " & TextBox1.Text & " " & TextBox2.Text, Principale.TextBox6.Text}).ExecuteNonQuery()
-        If objConnection.State = ConnectionState.Open Then objConnection.Close()
+        RegistraOperazione(objConnection, "Salvati gli occhiali del " & DateTimePicker6.Value.Date & " del Cliente: " & TextBox1.Text & " " & TextBox2.Text)
         riempiocchiali()
         ComboBox1.SelectedIndex = Array.IndexOf(IDocchiale, Salvato)
         MsgBox("I dati degli occhiali sono stati salvati.")
     End Sub
-
-    ' The values added to the command's parameters, in order.
-    Private Function Parametri(ByVal Comando As OleDbCommand, ByVal Valori() As Object) As OleDbCommand
-        For Each Valore As Object In Valori
-            Comando.Parameters.AddWithValue("?", Valore)
-        Next
-        Return Comando
-    End Function
 
     Private Sub Button14_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button14.Click
         If ComboBox1.SelectedIndex < 0 Then Exit Sub
@@ -789,14 +776,13 @@ Partial Public Class SchedaCliente
         Next
         Dim Valori() As Object = {If(Lato = "D", DateTimePicker7, DateTimePicker8).Value.Date, Note(0), Note(1), Note(2), Note(3)}
         Dim Lente As String = If(Lato = "D", TextBox47.Text, TextBox48.Text)
-        If objConnection.State = ConnectionState.Closed Then objConnection.Open()
         If Lente = "" Then
-            Parametri(Parametri(New OleDbCommand("INSERT INTO LentiOcchiali" & Lato & "X (Data,Note1,Note2,Note3,Note4,Occhiale) VALUES (?,?,?,?,?,?)", objConnection), Valori), {TextBox46.Text}).ExecuteNonQuery()
-            Lente = New OleDbCommand("SELECT MAX(ID) FROM LentiOcchiali" & Lato & "X", objConnection).ExecuteScalar()
+            NuovoComando(objConnection, "INSERT INTO LentiOcchiali" & Lato & "X (Data,Note1,Note2,Note3,Note4,Occhiale) VALUES (?,?,?,?,?,?)", Valori.Concat({TextBox46.Text}).ToArray()).ExecuteNonQuery()
+            Lente = NuovoComando(objConnection, "SELECT MAX(ID) FROM LentiOcchiali" & Lato & "X").ExecuteScalar()
         Else
-            Parametri(Parametri(New OleDbCommand("UPDATE LentiOcchiali" & Lato & "X SET Data=?,Note1=?,Note2=?,Note3=?,Note4=? WHERE ID=?", objConnection), Valori), {Lente}).ExecuteNonQuery()
+            NuovoComando(objConnection, "UPDATE LentiOcchiali" & Lato & "X SET Data=?,Note1=?,Note2=?,Note3=?,Note4=? WHERE ID=?", Valori.Concat({Lente}).ToArray()).ExecuteNonQuery()
         End If
-        If objConnection.State = ConnectionState.Open Then objConnection.Close()
+        objConnection.Close()
         If Lato = "D" Then
             nuovalenteDX = 0
             NuovaLENTEDXAperta = 0

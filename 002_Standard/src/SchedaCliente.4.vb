@@ -29,11 +29,11 @@ Partial Public Class SchedaCliente
         End Select
 
         Dim strSQL As String
-        Dim selCMD As OleDbCommand
-        Dim selDR As OleDbDataReader
+        Dim selCMD As Common.DbCommand
+        Dim selDR As Common.DbDataReader
 
         strSQL = "SELECT count(*) FROM Table09 WHERE Codice='" + Codice + "' AND CampoA1='" + ID.ToString + "'"
-        selCMD = New OleDbCommand(strSQL, objConnection)
+        selCMD = NuovoComando(objConnection, strSQL)
         selDR = selCMD.ExecuteReader()
         selDR.Read()
 
@@ -44,8 +44,8 @@ Partial Public Class SchedaCliente
         If valore > 0 Then
 
             strSQL = "SELECT ID,CampoA2,CampoA3 FROM Table09 WHERE Codice='" + Codice + "' AND CampoA1='" + ID.ToString + "'"
-            Dim selCMD1 As New OleDbCommand(strSQL, objConnection)
-            Dim selDR1 As OleDbDataReader = selCMD1.ExecuteReader()
+            Dim selCMD1 = NuovoComando(objConnection, strSQL)
+            Dim selDR1 As Common.DbDataReader = selCMD1.ExecuteReader()
             selDR1.Read()
             TextBox76.Text = selDR1(0).ToString
             TextBox74.Text = selDR1(1).ToString
@@ -76,11 +76,11 @@ Partial Public Class SchedaCliente
         Try
 
             Dim strSQL As String
-            Dim selCMD As OleDbCommand
-            Dim selDR As OleDbDataReader
+            Dim selCMD As Common.DbCommand
+            Dim selDR As Common.DbDataReader
 
             strSQL = "SELECT count(*) FROM LentineScheda WHERE Cliente=" & ID & ""
-            selCMD = New OleDbCommand(strSQL, objConnection)
+            selCMD = NuovoComando(objConnection, strSQL)
             selDR = selCMD.ExecuteReader()
             selDR.Read()
 
@@ -90,8 +90,8 @@ Partial Public Class SchedaCliente
             If valore > 0 Then
 
                 strSQL = "SELECT ID FROM LentineScheda WHERE Cliente=" & ID & " ORDER BY Acquisto,ID"
-                Dim selCMD1 As New OleDbCommand(strSQL, objConnection)
-                Dim selDR1 As OleDbDataReader = selCMD1.ExecuteReader()
+                Dim selCMD1 = NuovoComando(objConnection, strSQL)
+                Dim selDR1 As Common.DbDataReader = selCMD1.ExecuteReader()
 
                 Dim i As Integer
                 For i = 0 To valore - 1
@@ -119,6 +119,8 @@ Partial Public Class SchedaCliente
     End Sub
 
     Private Sub NumeroProveLAC()
+        ' The LAC trials (ProveLAC) are kept in the Access file on both storages.
+        Dim objConnection As Common.DbConnection = ConnessioneAccess()
 
         If objConnection.State = ConnectionState.Closed Then
             objConnection.Open()
@@ -127,58 +129,58 @@ Partial Public Class SchedaCliente
         Dim NumeroProve As Integer = 0
 
         Dim strSQL As String
-        Dim selCMD1 As OleDbCommand
-        Dim selCMD2 As OleDbCommand
-        Dim selCMD3 As OleDbCommand
-        Dim selCMD4 As OleDbCommand
-        Dim selCMD5 As OleDbCommand
-        Dim selCMD6 As OleDbCommand
+        Dim selCMD1 As Common.DbCommand
+        Dim selCMD2 As Common.DbCommand
+        Dim selCMD3 As Common.DbCommand
+        Dim selCMD4 As Common.DbCommand
+        Dim selCMD5 As Common.DbCommand
+        Dim selCMD6 As Common.DbCommand
 
-        Dim selDR1 As OleDbDataReader
-        Dim selDR2 As OleDbDataReader
-        Dim selDR3 As OleDbDataReader
-        Dim selDR4 As OleDbDataReader
-        Dim selDR5 As OleDbDataReader
-        Dim selDR6 As OleDbDataReader
+        Dim selDR1 As Common.DbDataReader
+        Dim selDR2 As Common.DbDataReader
+        Dim selDR3 As Common.DbDataReader
+        Dim selDR4 As Common.DbDataReader
+        Dim selDR5 As Common.DbDataReader
+        Dim selDR6 As Common.DbDataReader
 
 
         strSQL = "SELECT count(*) FROM ProvaLAC1 WHERE Cliente=" & ID & ""
-        selCMD1 = New OleDbCommand(strSQL, objConnection)
+        selCMD1 = NuovoComando(objConnection, strSQL)
         selDR1 = selCMD1.ExecuteReader()
         selDR1.Read()
         NumeroProve += selDR1(0)
         selDR1.Close()
 
         strSQL = "SELECT count(*) FROM ProvaLAC2 WHERE Cliente=" & ID & ""
-        selCMD2 = New OleDbCommand(strSQL, objConnection)
+        selCMD2 = NuovoComando(objConnection, strSQL)
         selDR2 = selCMD2.ExecuteReader()
         selDR2.Read()
         NumeroProve += selDR2(0)
         selDR2.Close()
 
         strSQL = "SELECT count(*) FROM ProvaLAC3 WHERE Cliente=" & ID & ""
-        selCMD3 = New OleDbCommand(strSQL, objConnection)
+        selCMD3 = NuovoComando(objConnection, strSQL)
         selDR3 = selCMD3.ExecuteReader()
         selDR3.Read()
         NumeroProve += selDR3(0)
         selDR3.Close()
 
         strSQL = "SELECT count(*) FROM ProvaLAC4 WHERE Cliente=" & ID & ""
-        selCMD4 = New OleDbCommand(strSQL, objConnection)
+        selCMD4 = NuovoComando(objConnection, strSQL)
         selDR4 = selCMD4.ExecuteReader()
         selDR4.Read()
         NumeroProve += selDR4(0)
         selDR4.Close()
 
         strSQL = "SELECT count(*) FROM ProvaLAC5 WHERE Cliente=" & ID & ""
-        selCMD5 = New OleDbCommand(strSQL, objConnection)
+        selCMD5 = NuovoComando(objConnection, strSQL)
         selDR5 = selCMD5.ExecuteReader()
         selDR5.Read()
         NumeroProve += selDR5(0)
         selDR5.Close()
 
         strSQL = "SELECT count(*) FROM ProvaLAC6 WHERE Cliente=" & ID & ""
-        selCMD6 = New OleDbCommand(strSQL, objConnection)
+        selCMD6 = NuovoComando(objConnection, strSQL)
         selDR6 = selCMD6.ExecuteReader()
         selDR6.Read()
         NumeroProve += selDR6(0)
@@ -214,14 +216,12 @@ Partial Public Class SchedaCliente
         Dim NomeOperatore As String
 
         Dim DA As OleDbDataAdapter
-        Dim selCMD As OleDbCommand
-        Dim DR As OleDbDataReader
+        Dim selCMD As Common.DbCommand
+        Dim DR As Common.DbDataReader
         Dim strSQL As String
-        Dim comando As OleDbCommand
+        Dim comando As Common.DbCommand
 
         Dim DataApp As Date = DateTimePicker2.Value.Date
-        Dim DataStr As Object
-        DataStr = DataApp.Month & "/" & DataApp.Day & "/" & DataApp.Year
 
 
         Dim OraStr As Object
@@ -229,8 +229,6 @@ Partial Public Class SchedaCliente
 
 
         Dim DataAppIns As Date = DateTimePicker3.Value.Date
-        Dim DataStrIns As Object
-        DataStrIns = DataAppIns.Month & "/" & DataAppIns.Day & "/" & DataAppIns.Year
 
         If objConnection.State = ConnectionState.Closed Then
             objConnection.Open()
@@ -238,7 +236,7 @@ Partial Public Class SchedaCliente
 
         Dim esiste As Integer
         strSQL = "SELECT count(*) FROM Scadenzario WHERE LAC=?"
-        selCMD = New OleDbCommand(strSQL, objConnection)
+        selCMD = NuovoComando(objConnection, strSQL)
         selCMD.Parameters.AddWithValue("?", TextBox50.Text)
         DR = selCMD.ExecuteReader()
         DR.Read()
@@ -252,10 +250,12 @@ Partial Public Class SchedaCliente
             TextBox2.Text = TextBox2.Text.Replace("'", "''")
             Dim CampoS2 As String = Principale.TextBox6.Text.Replace("'", "''")
 
-            strSQL = "INSERT INTO Scadenzario (Data,Orario,Campo1,Campo2,Campo3,Nota1,Nota2,Nota3,Nota4,Datainserimento,Campo4,Campo5,Campo6,Cliente,LAC) VALUES (#" & DataStrIns & _
-                "#," & OraStr & ",'" & CampoS2 & "','Ricontatto','" & TextBox5.Text.Replace("'", "''") & "','(Scadenza L.A.C.)','','','',#" & DataStr & "#,'" & TextBox1.Text & " " & TextBox2.Text & "','Vendita','" & TextBox6.Text.Replace("'", "''") & "'," & ID & ",?)"
+            strSQL = "INSERT INTO Scadenzario (Data,Orario,Campo1,Campo2,Campo3,Nota1,Nota2,Nota3,Nota4,Datainserimento,Campo4,Campo5,Campo6,Cliente,LAC) VALUES (?" & _
+                "," & OraStr & ",'" & CampoS2 & "','Ricontatto','" & TextBox5.Text.Replace("'", "''") & "','(Scadenza L.A.C.)','','','',?,'" & TextBox1.Text & " " & TextBox2.Text & "','Vendita','" & TextBox6.Text.Replace("'", "''") & "'," & ID & ",?)"
 
-            comando = New OleDbCommand(strSQL, objConnection)
+            comando = NuovoComando(objConnection, strSQL)
+            comando.Parameters.AddWithValue("?", DataAppIns)
+            comando.Parameters.AddWithValue("?", DataApp)
             comando.Parameters.AddWithValue("?", TextBox50.Text)
             DA = comando.ExecuteScalar
 
@@ -277,8 +277,9 @@ Partial Public Class SchedaCliente
             TextBox2.Text = TextBox2.Text.Replace("'", "''")
             TextBox3.Text = TextBox3.Text.Replace("'", "''")
 
-            strSQL = "INSERT INTO Operazioni (Data,Ora,Testo,Utente) VALUES ('" & Now.Date & "','" & Now.Hour & ":" & Now.Minute & "','Inserita la scadenza lentine : " & TextBox1.Text & " " & TextBox2.Text & " Del " & DateTimePicker3.Value.Date & " Ore:" & Now.Hour.ToString & ":00 ','" & NomeOperatore & "');"
-            comando = New OleDbCommand(strSQL, objConnection)
+            strSQL = "INSERT INTO Operazioni (Data,Ora,Testo,Utente) VALUES (?,'" & Now.Hour & ":" & Now.Minute & "','Inserita la scadenza lentine : " & TextBox1.Text & " " & TextBox2.Text & " Del " & DateTimePicker3.Value.Date & " Ore:" & Now.Hour.ToString & ":00 ','" & NomeOperatore & "');"
+            comando = NuovoComando(objConnection, strSQL)
+            comando.Parameters.AddWithValue("?", Now.Date)
             DA = comando.ExecuteScalar
 
             TextBox1.Text = TextBox1.Text.Replace("''", "'")
@@ -298,11 +299,13 @@ Partial Public Class SchedaCliente
             TextBox2.Text = TextBox2.Text.Replace("'", "''")
             Dim CampoS2 As String = Principale.TextBox6.Text.Replace("'", "''")
 
-            strSQL = "UPDATE Scadenzario SET Data=#" & DataStrIns & "#,Campo1='" & CampoS2 & "',"
+            strSQL = "UPDATE Scadenzario SET Data=?,Campo1='" & CampoS2 & "',"
             strSQL = strSQL & "Campo2='Ricontatto',Campo3='" & TextBox5.Text.Replace("'", "''") & "',Nota1='(Scadenza L.A.C.)',Nota2='',Nota3='',Nota4=''," & _
-                "Datainserimento=#" & DataStr & "#,Campo4='" & TextBox1.Text & " " & TextBox2.Text & "',Campo5='Vendita',Campo6='" & TextBox6.Text.Replace("'", "''") & "',Cliente=" & ID & ""
+                "Datainserimento=?,Campo4='" & TextBox1.Text & " " & TextBox2.Text & "',Campo5='Vendita',Campo6='" & TextBox6.Text.Replace("'", "''") & "',Cliente=" & ID & ""
             strSQL = strSQL + " WHERE LAC=?"
-            comando = New OleDbCommand(strSQL, objConnection)
+            comando = NuovoComando(objConnection, strSQL)
+            comando.Parameters.AddWithValue("?", DataAppIns)
+            comando.Parameters.AddWithValue("?", DataApp)
             comando.Parameters.AddWithValue("?", TextBox50.Text)
             DA = comando.ExecuteScalar
 
@@ -324,8 +327,9 @@ Partial Public Class SchedaCliente
             TextBox2.Text = TextBox2.Text.Replace("'", "''")
             TextBox3.Text = TextBox3.Text.Replace("'", "''")
 
-            strSQL = "INSERT INTO Operazioni (Data,Ora,Testo,Utente) VALUES ('" & Now.Date & "','" & Now.Hour & ":" & Now.Minute & "','Modificata la scadenza lentine : " & TextBox1.Text & " " & TextBox2.Text & " Del " & DateTimePicker3.Value.Date & " Ore:" & Now.Hour.ToString & ":00 ','" & NomeOperatore & "');"
-            comando = New OleDbCommand(strSQL, objConnection)
+            strSQL = "INSERT INTO Operazioni (Data,Ora,Testo,Utente) VALUES (?,'" & Now.Hour & ":" & Now.Minute & "','Modificata la scadenza lentine : " & TextBox1.Text & " " & TextBox2.Text & " Del " & DateTimePicker3.Value.Date & " Ore:" & Now.Hour.ToString & ":00 ','" & NomeOperatore & "');"
+            comando = NuovoComando(objConnection, strSQL)
+            comando.Parameters.AddWithValue("?", Now.Date)
             DA = comando.ExecuteScalar
 
             TextBox1.Text = TextBox1.Text.Replace("''", "'")

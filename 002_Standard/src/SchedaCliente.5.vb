@@ -12,12 +12,10 @@ Partial Public Class SchedaCliente
 
 
     Private Sub salvalentine()
-        Dim appcomm As OleDbCommand
+        Dim appcomm As Common.DbCommand
         Dim appdata As Date
         Dim appscadenza As Date
-        Dim appacquisto As Object
-        Dim appscad As Object
-        Dim verificascheda As OleDbDataReader
+        Dim verificascheda As Common.DbDataReader
         Dim note(3) As String
         note(0) = ""
         note(1) = ""
@@ -25,7 +23,7 @@ Partial Public Class SchedaCliente
         note(3) = ""
         Dim i As Integer
         Dim verificalentine As Integer
-        Dim comm As OleDbCommand
+        Dim comm As Common.DbCommand
         Dim da As OleDbDataAdapter
         Dim query As String
         Dim maxIDtratt As Integer = 0
@@ -48,7 +46,7 @@ Partial Public Class SchedaCliente
         End If
 
         query = "SELECT count(*) FROM LentineScheda WHERE ID=" & IDLentine & ""
-        comm = New OleDbCommand(query, objConnection)
+        comm = NuovoComando(objConnection, query)
         verificascheda = comm.ExecuteReader
         verificascheda.Read()
         verificalentine = verificascheda.Item(0)
@@ -56,8 +54,6 @@ Partial Public Class SchedaCliente
 
         appdata = DateTimePicker2.Value.Date
         appscadenza = DateTimePicker3.Value.Date
-        appscad = appscadenza.Month & "/" & appscadenza.Day & "/" & appscadenza.Year
-        appacquisto = appdata.Month & "/" & appdata.Day & "/" & appdata.Year
 
         TextBox52.Text = TextBox52.Text.Replace("'", "''")
         TextBox53.Text = TextBox53.Text.Replace("'", "''")
@@ -83,12 +79,14 @@ Partial Public Class SchedaCliente
 
         If verificalentine > 0 Then
             query = "UPDATE LentineScheda SET "
-            query = query & "Acquisto=#" & appacquisto & "#,Scadenza=#" & appscad & "#,"
+            query = query & "Acquisto=?,Scadenza=?,"
             query = query & "ProduttoreD='" & TextBox72.Text & "',ModelloD='" & TextBox71.Text & "',SperaD='" & TextBox69.Text & "',CilindroD='" & TextBox68.Text & "',AsseD='" & TextBox67.Text & "',RBaseD='" & TextBox64.Text & "',DiametroD='" & TextBox63.Text & "',"
             query = query & "ProduttoreS='" & TextBox61.Text & "',ModelloS='" & TextBox60.Text & "',SperaS='" & TextBox58.Text & "',CilindroS='" & TextBox57.Text & "',AsseS='" & TextBox56.Text & "',RBaseS='" & TextBox53.Text & "',DiametroS='" & TextBox52.Text & "',"
             query = query & "NOTE1='" & note(0) & "',NOTE2='" & note(1) & "',NOTE3='" & note(2) & "',NOTE4='" & note(3) & "',MaterialeD='" & TextBox85.Text & "',MaterialeS='" & TextBox86.Text & "',ADDizionaleD='" & TextBox91.Text & "',ADDizionaleS='" & TextBox92.Text & "',BarcodeDX='" & TextBox88.Text & "',BarcodeSX='" & TextBox87.Text & "' "
             query = query & "WHERE ID=" & IDLentine & ""
-            appcomm = New OleDbCommand(query, objConnection)
+            appcomm = NuovoComando(objConnection, query)
+            appcomm.Parameters.AddWithValue("?", appdata)
+            appcomm.Parameters.AddWithValue("?", appscadenza)
             Dim aux As OleDbDataAdapter
             aux = appcomm.ExecuteScalar
 
@@ -96,13 +94,15 @@ Partial Public Class SchedaCliente
             query = "INSERT INTO LentineScheda (Cliente,Acquisto,Scadenza,"
             query = query & "ProduttoreD,ModelloD,SperaD,CilindroD,AsseD,RBaseD,DiametroD,"
             query = query & "ProduttoreS,ModelloS,SperaS,CilindroS,AsseS,RBaseS,DiametroS,"
-            query = query & "NOTE1,NOTE2,NOTE3,NOTE4,MaterialeD,MaterialeS,ADDizionaleD,ADDizionaleS) VALUES (" & ID & ",'" & appacquisto & "','" & appscad & "',"
+            query = query & "NOTE1,NOTE2,NOTE3,NOTE4,MaterialeD,MaterialeS,ADDizionaleD,ADDizionaleS) VALUES (" & ID & ",?,?,"
             query = query & "'" & TextBox72.Text & "','" & TextBox71.Text & "','" & TextBox69.Text & "','" & TextBox68.Text & "','" & TextBox67.Text & "','" & TextBox64.Text & "','" & TextBox63.Text & "',"
             query = query & "'" & TextBox61.Text & "','" & TextBox60.Text & "','" & TextBox58.Text & "','" & TextBox57.Text & "','" & TextBox56.Text & "','" & TextBox53.Text & "','" & TextBox52.Text & "',"
             query = query & "'" & note(0) & "','" & note(1) & "','" & note(2) & "','" & note(3) & "','" & TextBox85.Text & "','" & TextBox86.Text & "','" & TextBox91.Text & "','" & TextBox92.Text & "')"
-            Dim comm1 As OleDbCommand
+            Dim comm1 As Common.DbCommand
             Dim da1 As OleDbDataAdapter
-            comm1 = New OleDbCommand(query, objConnection)
+            comm1 = NuovoComando(objConnection, query)
+            comm1.Parameters.AddWithValue("?", appdata)
+            comm1.Parameters.AddWithValue("?", appscadenza)
             da1 = comm1.ExecuteScalar
 
         End If
@@ -140,9 +140,10 @@ Partial Public Class SchedaCliente
         TextBox1.Text = TextBox1.Text.Replace("'", "''")
         TextBox2.Text = TextBox2.Text.Replace("'", "''")
 
-        query = "INSERT INTO Operazioni (Data,Ora,Testo,Utente) VALUES ('" & Now.Date & "','" & Now.Hour & ":" & Now.Minute & "','Modificati i dati Lentine del Cliente: " & TextBox1.Text & " " & TextBox2.Text & "','" & appOperatore & "');"
+        query = "INSERT INTO Operazioni (Data,Ora,Testo,Utente) VALUES (?,'" & Now.Hour & ":" & Now.Minute & "','Modificati i dati Lentine del Cliente: " & TextBox1.Text & " " & TextBox2.Text & "','" & appOperatore & "');"
 
-        comm = New OleDbCommand(query, objConnection)
+        comm = NuovoComando(objConnection, query)
+        comm.Parameters.AddWithValue("?", Now.Date)
         da = comm.ExecuteScalar
         TextBox1.Text = TextBox1.Text.Replace("''", "'")
         TextBox2.Text = TextBox2.Text.Replace("''", "'")
@@ -226,9 +227,9 @@ Partial Public Class SchedaCliente
     End Sub
 
     Private Sub caricadativisita()
-        Dim appocomm As OleDbCommand
+        Dim appocomm As Common.DbCommand
         Dim appodata As Date
-        Dim appoprescrizione As OleDbDataReader
+        Dim appoprescrizione As Common.DbDataReader
         Dim query As String
         If objConnection.State = ConnectionState.Closed Then
             objConnection.Open()
@@ -236,8 +237,11 @@ Partial Public Class SchedaCliente
 
 
         query = "SELECT * FROM Visite WHERE ID=" & ComboBox2.SelectedItem.ToString.Substring(3, ComboBox2.SelectedItem.ToString.Length - 4) & ""
-        appocomm = New OleDbCommand(query, objConnection)
-        appoprescrizione = appocomm.ExecuteReader
+        appocomm = NuovoComando(objConnection, query)
+        ' The visit is read whole first: the queries below run on the same connection.
+        Dim Visita As New DataTable
+        Visita.Load(appocomm.ExecuteReader)
+        appoprescrizione = Visita.CreateDataReader()
         appoprescrizione.Read()
         appodata = appoprescrizione.Item(2)
         TextBox42.Text = appoprescrizione.Item(0)
@@ -293,10 +297,10 @@ Partial Public Class SchedaCliente
 
 
         Dim verificavisite As Integer
-        Dim comm As OleDbCommand
-        Dim appvervisite As OleDbDataReader
+        Dim comm As Common.DbCommand
+        Dim appvervisite As Common.DbDataReader
 
-        comm = New OleDbCommand(query, objConnection)
+        comm = NuovoComando(objConnection, query)
         appvervisite = comm.ExecuteReader
         appvervisite.Read()
         verificavisite = appvervisite.Item(0)
@@ -344,9 +348,9 @@ Partial Public Class SchedaCliente
                     query = "UPDATE Visite SET Sistema='I' WHERE ID=" & appoprescrizione.Item(0)
                 End If
 
-                Dim appcomm As OleDbCommand
+                Dim appcomm As Common.DbCommand
                 Dim appdata As OleDbDataAdapter
-                appcomm = New OleDbCommand(query, objConnection)
+                appcomm = NuovoComando(objConnection, query)
                 appdata = appcomm.ExecuteScalar
             Else
                 If appoprescrizione.Item(61).ToString = "T" Then
@@ -469,39 +473,17 @@ Partial Public Class SchedaCliente
     End Function
 
     Private Sub salvanuovavisita()
-        If objConnection.State = ConnectionState.Closed Then objConnection.Open()
         Dim Valori As List(Of Object) = ValoriVisita()
-        Dim Comando As New OleDbCommand("INSERT INTO Visite (" & ColonneVisita & ") VALUES (" & String.Join(",", Valori.ConvertAll(Function(v) "?")) & ")", objConnection)
-        For Each Valore As Object In Valori
-            Comando.Parameters.AddWithValue("?", Valore)
-        Next
-        Comando.ExecuteNonQuery()
-        Comando = New OleDbCommand("INSERT INTO Operazioni (Data,Ora,Testo,Utente) VALUES (?,?,?,?)", objConnection)
-        Comando.Parameters.AddWithValue("?", CStr(Now.Date))
-        Comando.Parameters.AddWithValue("?", Now.Hour & ":" & Now.Minute)
-        Comando.Parameters.AddWithValue("?", "Inserita la visita del " & DateTimePicker5.Value.Date & " del Cliente: " & TextBox1.Text & " " & TextBox2.Text)
-        Comando.Parameters.AddWithValue("?", Principale.TextBox6.Text)
-        Comando.ExecuteNonQuery()
-        If objConnection.State = ConnectionState.Open Then objConnection.Close()
+        NuovoComando(objConnection, "INSERT INTO Visite (" & ColonneVisita & ") VALUES (" & Segnaposti(Valori.Count) & ")", Valori.ToArray()).ExecuteNonQuery()
+        RegistraOperazione(objConnection, "Inserita la visita del " & DateTimePicker5.Value.Date & " del Cliente: " & TextBox1.Text & " " & TextBox2.Text)
         nuovavisita = 0
     End Sub
 
     Private Sub salvamodifichevisita()
-        If objConnection.State = ConnectionState.Closed Then objConnection.Open()
         Dim Valori As List(Of Object) = ValoriVisita()
-        Dim Comando As New OleDbCommand("UPDATE Visite SET " & String.Join("=?,", ColonneVisita.Split(","c)) & "=? WHERE ID=?", objConnection)
-        For Each Valore As Object In Valori
-            Comando.Parameters.AddWithValue("?", Valore)
-        Next
-        Comando.Parameters.AddWithValue("?", IDvisita)
-        Comando.ExecuteNonQuery()
-        Comando = New OleDbCommand("INSERT INTO Operazioni (Data,Ora,Testo,Utente) VALUES (?,?,?,?)", objConnection)
-        Comando.Parameters.AddWithValue("?", CStr(Now.Date))
-        Comando.Parameters.AddWithValue("?", Now.Hour & ":" & Now.Minute)
-        Comando.Parameters.AddWithValue("?", "Modificata la visita del " & DateTimePicker5.Value.Date & " del Cliente: " & TextBox1.Text & " " & TextBox2.Text)
-        Comando.Parameters.AddWithValue("?", Principale.TextBox6.Text)
-        Comando.ExecuteNonQuery()
-        If objConnection.State = ConnectionState.Open Then objConnection.Close()
+        Valori.Add(IDvisita)
+        NuovoComando(objConnection, "UPDATE Visite SET " & String.Join("=?,", ColonneVisita.Split(","c)) & "=? WHERE ID=?", Valori.ToArray()).ExecuteNonQuery()
+        RegistraOperazione(objConnection, "Modificata la visita del " & DateTimePicker5.Value.Date & " del Cliente: " & TextBox1.Text & " " & TextBox2.Text)
         MsgBox("La visita è stata modificata.", MsgBoxStyle.Information)
     End Sub
 

@@ -12,29 +12,14 @@ Partial Public Class SchedaCliente
         On Error GoTo Errore
 
         Dim data As DateTime
-        Dim mese, giorno, anno As String
-        Dim dataVisita As Object
         data = DateTimePicker5.Value.Date.ToString.Substring(0, 10)
-        mese = data.Month
-        giorno = data.Day
-        anno = data.Year
-        ' Date literals between # are read as month/day/year, so the parts are joined in that
-        ' order. Month 3, day 5 gives "3/5/" followed by the year, whatever the machine's culture
-        ' is.
-        dataVisita = mese & "/" & giorno & "/" & anno
 
         Dim oraVisita As Object
         ' Orario gets the current hour as a bare number, not the visit time.
         oraVisita = DateTime.Now.Hour.ToString
 
         Dim data2 As DateTime
-        Dim mese2, giorno2, anno2 As String
-        Dim dataScad As Object
         data2 = DateTimePicker4.Value.Date
-        mese2 = data2.Month
-        giorno2 = data2.Day
-        anno2 = data2.Year
-        dataScad = mese2 & "/" & giorno2 & "/" & anno2
 
         ' The connection may have been left open or closed by an earlier step, so it is opened
         ' only when closed.
@@ -44,11 +29,11 @@ Partial Public Class SchedaCliente
 
         Dim sqlquery As String
         sqlquery = "SELECT count(*) FROM Scadenzario WHERE VISITA=?"
-        Dim comando As New OleDbCommand(sqlquery, objConnection)
+        Dim comando = NuovoComando(objConnection, sqlquery)
         ' CLng raises an error on an empty or non-numeric TextBox42, which lands in Errore before
         ' anything is written.
         comando.Parameters.AddWithValue("@VISITA", CLng(TextBox42.Text))
-        Dim reader As OleDbDataReader = comando.ExecuteReader()
+        Dim reader As Common.DbDataReader = comando.ExecuteReader()
         Dim trovato As Integer
         reader.Read()
         trovato = CInt(reader.Item(0))
@@ -57,12 +42,14 @@ Partial Public Class SchedaCliente
         If trovato = 0 Then
             Dim ut As String
             ut = Principale.TextBox6.Text
-            sqlquery = "INSERT INTO Scadenzario (Data,Orario,Campo1,Campo2,Campo3,Nota1,Nota2,Nota3,Nota4,Datainserimento,Campo4,Campo5,Campo6,Cliente,VISITA) VALUES (#" & dataScad & "#," & oraVisita & ",?,'Ricontatto',?,'(Visita di Controllo)','','','',#" & dataVisita & "#,?,'Visita',?," & ID & ",?)"
-            Dim comando22 As New OleDbCommand(sqlquery, objConnection)
+            sqlquery = "INSERT INTO Scadenzario (Data,Orario,Campo1,Campo2,Campo3,Nota1,Nota2,Nota3,Nota4,Datainserimento,Campo4,Campo5,Campo6,Cliente,VISITA) VALUES (?," & oraVisita & ",?,'Ricontatto',?,'(Visita di Controllo)','','','',?,?,'Visita',?," & ID & ",?)"
+            Dim comando22 = NuovoComando(objConnection, sqlquery)
             ' OLE DB parameters are bound by position, not by name. The AddWithValue calls must
             ' follow the order of the ? marks: Campo1, Campo3, Campo4, Campo6, VISITA.
+            comando22.Parameters.AddWithValue("@Data", data2)
             comando22.Parameters.AddWithValue("@Campo1", ut)
             comando22.Parameters.AddWithValue("@Campo3", TextBox5.Text)
+            comando22.Parameters.AddWithValue("@Datainserimento", data)
             comando22.Parameters.AddWithValue("@Campo4", TextBox1.Text & " " & TextBox2.Text)
             comando22.Parameters.AddWithValue("@Campo6", TextBox6.Text)
             comando22.Parameters.AddWithValue("@VISITA", CLng(TextBox42.Text))
@@ -82,8 +69,9 @@ Partial Public Class SchedaCliente
 
             Dim sqlquery3 As String
             ' Hour and minute are not zero-padded, so 9:05 is stored as "9:5".
-            sqlquery3 = "INSERT INTO Operazioni (Data,Ora,Testo,Utente) VALUES ('" & Now.Date & "','" & Now.Hour & ":" & Now.Minute & "',?,?);"
-            Dim Operazioni As New OleDbCommand(sqlquery3, objConnection)
+            sqlquery3 = "INSERT INTO Operazioni (Data,Ora,Testo,Utente) VALUES (?,'" & Now.Hour & ":" & Now.Minute & "',?,?);"
+            Dim Operazioni = NuovoComando(objConnection, sqlquery3)
+            Operazioni.Parameters.AddWithValue("@Data", Now.Date)
             Operazioni.Parameters.AddWithValue("@Testo", "Inserita la scadenza Visita : " & TextBox1.Text & " " & TextBox2.Text & " Del " & DateTimePicker3.Value.Date & " Ore:" & DateTime.Now.Hour.ToString & ":00 ")
             Operazioni.Parameters.AddWithValue("@Utente", utent)
             Dim dsO As OleDb.OleDbDataAdapter = Operazioni.ExecuteScalar()
@@ -97,15 +85,17 @@ Partial Public Class SchedaCliente
             ut = Principale.TextBox6.Text
             ' Same fixed values as the insert branch, so an updated reminder matches a freshly
             ' inserted one. Orario is left as it was.
-            sqlquery = "UPDATE Scadenzario SET Data=#" & dataScad & "#,Campo1=?,"
+            sqlquery = "UPDATE Scadenzario SET Data=?,Campo1=?,"
             sqlquery = sqlquery & "Campo2='Ricontatto',Campo3=?,Nota1='(Visita di Controllo)',Nota2='',Nota3='',Nota4='',"
-            sqlquery = sqlquery & "Datainserimento=#" & dataVisita & "#,Campo4=?,Campo5='Visita',Campo6=?,Cliente=" & ID & ""
+            sqlquery = sqlquery & "Datainserimento=?,Campo4=?,Campo5='Visita',Campo6=?,Cliente=" & ID & ""
             sqlquery = sqlquery & " WHERE VISITA=?"
-            Dim comando22 As New OleDbCommand(sqlquery, objConnection)
+            Dim comando22 = NuovoComando(objConnection, sqlquery)
             ' Positional binding again. The order must stay Campo1, Campo3, Campo4, Campo6, and
             ' VISITA last for the WHERE clause.
+            comando22.Parameters.AddWithValue("@Data", data2)
             comando22.Parameters.AddWithValue("@Campo1", ut)
             comando22.Parameters.AddWithValue("@Campo3", TextBox5.Text)
+            comando22.Parameters.AddWithValue("@Datainserimento", data)
             comando22.Parameters.AddWithValue("@Campo4", TextBox1.Text & " " & TextBox2.Text)
             comando22.Parameters.AddWithValue("@Campo6", TextBox6.Text)
             comando22.Parameters.AddWithValue("@VISITA", CLng(TextBox42.Text))
@@ -124,8 +114,9 @@ Partial Public Class SchedaCliente
             TextBox3.Text = TextBox3.Text.Replace("'", "''")
 
             Dim sqlquery3 As String
-            sqlquery3 = "INSERT INTO Operazioni (Data,Ora,Testo,Utente) VALUES ('" & Now.Date & "','" & Now.Hour & ":" & Now.Minute & "',?,?);"
-            Dim Operazioni As New OleDbCommand(sqlquery3, objConnection)
+            sqlquery3 = "INSERT INTO Operazioni (Data,Ora,Testo,Utente) VALUES (?,'" & Now.Hour & ":" & Now.Minute & "',?,?);"
+            Dim Operazioni = NuovoComando(objConnection, sqlquery3)
+            Operazioni.Parameters.AddWithValue("@Data", Now.Date)
             Operazioni.Parameters.AddWithValue("@Testo", "Modificata la scadenza Visita : " & TextBox1.Text & " " & TextBox2.Text & " Del " & DateTimePicker3.Value.Date & " Ore:" & DateTime.Now.Hour.ToString & ":00 ")
             Operazioni.Parameters.AddWithValue("@Utente", utent)
             Dim dsO As OleDb.OleDbDataAdapter = Operazioni.ExecuteScalar()
@@ -208,26 +199,13 @@ Errore:
         End If
 
         Dim data As DateTime
-        Dim mese, giorno, anno As String
-        Dim dataInserimento As Object
         data = DateTimePicker5.Value.Date
-        mese = data.Month
-        giorno = data.Day
-        anno = data.Year
-        dataInserimento = mese & "/" & giorno & "/" & anno
 
         Dim datainser As Object
         datainser = DateTime.Now.Hour.ToString
 
         Dim data2 As DateTime
-        Dim mese2, giorno2, anno2 As String
-        Dim dataScad As Object
-        ' Only month, day and year are used, so the picker's time part is dropped.
         data2 = DateTimePicker4.Value
-        mese2 = data2.Month
-        giorno2 = data2.Day
-        anno2 = data2.Year
-        dataScad = mese2 & "/" & giorno2 & "/" & anno2
 
         Dim ut As String
         ut = Principale.TextBox6.Text
@@ -235,14 +213,16 @@ Errore:
         Dim sqlquery As String
         ' The parameters bind by position: Campo1, Nota1..Nota4, Campo4, VISITA. Campo3 and Campo6
         ' are written as empty literals, not parameters.
-        sqlquery = "INSERT INTO Scadenzario (Data,Orario,Campo1,Campo2,Campo3,Nota1,Nota2,Nota3,Nota4,Datainserimento,Campo4,Campo5,Campo6,Cliente,VISITA) VALUES (#" & dataScad & "#," & datainser & ",?,'Visita','',?,?,?,?,#" & dataInserimento & "#,?,'Controllo','',"
+        sqlquery = "INSERT INTO Scadenzario (Data,Orario,Campo1,Campo2,Campo3,Nota1,Nota2,Nota3,Nota4,Datainserimento,Campo4,Campo5,Campo6,Cliente,VISITA) VALUES (?," & datainser & ",?,'Visita','',?,?,?,?,?,?,'Controllo','',"
         sqlquery = sqlquery & ID & ",?)"
-        Dim comando As New OleDbCommand(sqlquery, objConnection)
+        Dim comando = NuovoComando(objConnection, sqlquery)
+        comando.Parameters.AddWithValue("@Data", data2.Date)
         comando.Parameters.AddWithValue("@Campo1", ut)
         comando.Parameters.AddWithValue("@Nota1", dataVisita(0))
         comando.Parameters.AddWithValue("@Nota2", dataVisita(1))
         comando.Parameters.AddWithValue("@Nota3", dataVisita(2))
         comando.Parameters.AddWithValue("@Nota4", dataVisita(3))
+        comando.Parameters.AddWithValue("@Datainserimento", data)
         comando.Parameters.AddWithValue("@Campo4", TextBox1.Text & " " & TextBox2.Text)
         comando.Parameters.AddWithValue("@VISITA", CLng(TextBox42.Text))
         Dim ds As OleDb.OleDbDataAdapter = comando.ExecuteScalar()
@@ -259,8 +239,9 @@ Errore:
         utent = Principale.TextBox6.Text
         TextBox3.Text = TextBox3.Text.Replace("'", "''")
         Dim sqlquery3 As String
-        sqlquery3 = "INSERT INTO Operazioni (Data,Ora,Testo,Utente) VALUES ('" & Now.Date & "','" & Now.Hour & ":" & Now.Minute & "',?,?);"
-        Dim Operazioni As New OleDbCommand(sqlquery3, objConnection)
+        sqlquery3 = "INSERT INTO Operazioni (Data,Ora,Testo,Utente) VALUES (?,'" & Now.Hour & ":" & Now.Minute & "',?,?);"
+        Dim Operazioni = NuovoComando(objConnection, sqlquery3)
+        Operazioni.Parameters.AddWithValue("@Data", Now.Date)
         Operazioni.Parameters.AddWithValue("@Testo", "Inserita la scadenza visita: " & TextBox1.Text & " " & TextBox2.Text & " Visita: " & ComboBox2.Text & " Del " & DateTimePicker5.Value.Date.ToString.Substring(0, 10) & " Ore:" & DateTime.Now.Hour.ToString & ":00")
         Operazioni.Parameters.AddWithValue("@Utente", utent)
         Dim ds4 As OleDb.OleDbDataAdapter = Operazioni.ExecuteScalar()

@@ -7,21 +7,21 @@ Partial Public Class SchedaCliente
 
     Private Sub eliminaocchiali()
         If objConnection.State = ConnectionState.Closed Then objConnection.Open()
-        Dim cmd As OleDb.OleDbCommand
+        Dim cmd As Common.DbCommand
         Dim dataAdapter As OleDb.OleDbDataAdapter
-        Dim cmd1 As OleDb.OleDbCommand
+        Dim cmd1 As Common.DbCommand
         Dim dataAdapter1 As OleDb.OleDbDataAdapter
-        Dim cmd2 As OleDb.OleDbCommand
+        Dim cmd2 As Common.DbCommand
         Dim dataAdapter2 As OleDb.OleDbDataAdapter
-        Dim cmd3 As OleDb.OleDbCommand
+        Dim cmd3 As Common.DbCommand
         Dim dataAdapter3 As OleDb.OleDbDataAdapter
-        Dim drLettore As OleDb.OleDbDataReader
+        Dim drLettore As Common.DbDataReader
         Dim idmontatura
         Dim strSql As String
         ' IDocchiale must stay in step with ComboBox1's items, index for index. If nothing is
         ' selected, SelectedIndex is -1 and the array access throws.
         strSql = "SELECT Montatura FROM Occhiali WHERE ID=" & IDocchiale(ComboBox1.SelectedIndex)
-        cmd = New OleDb.OleDbCommand(strSql, objConnection)
+        cmd = NuovoComando(objConnection, strSql)
         drLettore = cmd.ExecuteReader
         ' The Read result is not checked, so a row for the selected glasses must exist. Otherwise
         ' the read of column 0 throws.
@@ -31,16 +31,16 @@ Partial Public Class SchedaCliente
         ' The frame ID is read before anything is deleted. Its only source is the Occhiali row,
         ' which is removed last.
         strSql = "DELETE FROM Montature WHERE ID=" & idmontatura
-        cmd1 = New OleDb.OleDbCommand(strSql, objConnection)
+        cmd1 = NuovoComando(objConnection, strSql)
         dataAdapter = cmd1.ExecuteScalar
         strSql = "DELETE FROM LentiOcchialiDX WHERE Occhiale=" & IDocchiale(ComboBox1.SelectedIndex)
-        cmd2 = New OleDb.OleDbCommand(strSql, objConnection)
+        cmd2 = NuovoComando(objConnection, strSql)
         dataAdapter1 = cmd2.ExecuteScalar
         strSql = "DELETE FROM LentiOcchialiSX WHERE Occhiale=" & IDocchiale(ComboBox1.SelectedIndex)
-        cmd3 = New OleDb.OleDbCommand(strSql, objConnection)
+        cmd3 = NuovoComando(objConnection, strSql)
         dataAdapter2 = cmd3.ExecuteScalar
         strSql = "DELETE FROM Occhiali WHERE ID=" & IDocchiale(ComboBox1.SelectedIndex)
-        cmd3 = New OleDb.OleDbCommand(strSql, objConnection)
+        cmd3 = NuovoComando(objConnection, strSql)
         dataAdapter3 = cmd3.ExecuteScalar
         If objConnection.State = ConnectionState.Open Then objConnection.Close()
         If objConnection.State = ConnectionState.Closed Then objConnection.Open()
@@ -54,8 +54,9 @@ Partial Public Class SchedaCliente
         TextBox2.Text = TextBox2.Text.Replace("'", "''")
         ' Ora has no zero padding: 9 hours 5 minutes is stored as "9:5". Now.Date is turned into
         ' text with the current culture's format.
-        strSql = "INSERT INTO Operazioni (Data,Ora,Testo,Utente) VALUES ('" & Now.Date & "','" & Now.Hour & ":" & Now.Minute & "','Eliminato L''occhiale " & ComboBox1.SelectedItem.ToString.Replace("'", "''") & ", del Cliente: " & TextBox1.Text & " " & TextBox2.Text & "','" & user & "');"
-        cmd3 = New OleDb.OleDbCommand(strSql, objConnection)
+        strSql = "INSERT INTO Operazioni (Data,Ora,Testo,Utente) VALUES (?,'" & Now.Hour & ":" & Now.Minute & "','Eliminato L''occhiale " & ComboBox1.SelectedItem.ToString.Replace("'", "''") & ", del Cliente: " & TextBox1.Text & " " & TextBox2.Text & "','" & user & "');"
+        cmd3 = NuovoComando(objConnection, strSql)
+        cmd3.Parameters.AddWithValue("?", Now.Date)
         dataAdapter3 = cmd3.ExecuteScalar
         TextBox1.Text = TextBox1.Text.Replace("''", "'")
         TextBox2.Text = TextBox2.Text.Replace("''", "'")
@@ -82,13 +83,13 @@ Partial Public Class SchedaCliente
     End Sub
     Private Sub eliminavisita()
         If objConnection.State = ConnectionState.Closed Then objConnection.Open()
-        Dim cmd As OleDb.OleDbCommand
+        Dim cmd As Common.DbCommand
         Dim dataAdapter As OleDb.OleDbDataAdapter
-        Dim cmd1 As OleDb.OleDbCommand
+        Dim cmd1 As Common.DbCommand
         Dim dataAdapter1 As OleDb.OleDbDataAdapter
         Dim strSql As String
         strSql = "DELETE FROM Visite WHERE ID=" & IDvisita
-        cmd = New OleDb.OleDbCommand(strSql, objConnection)
+        cmd = NuovoComando(objConnection, strSql)
         dataAdapter = cmd.ExecuteScalar
         If objConnection.State = ConnectionState.Open Then objConnection.Close()
         If objConnection.State = ConnectionState.Closed Then objConnection.Open()
@@ -97,8 +98,9 @@ Partial Public Class SchedaCliente
         user = user.Replace("'", "''")
         TextBox1.Text = TextBox1.Text.Replace("'", "''")
         TextBox2.Text = TextBox2.Text.Replace("'", "''")
-        strSql = "INSERT INTO Operazioni (Data,Ora,Testo,Utente) VALUES ('" & Now.Date & "','" & Now.Hour & ":" & Now.Minute & "','Eliminato la visita in data " & ComboBox2.SelectedItem.ToString.Replace("'", "''") & ", del Cliente: " & TextBox1.Text & " " & TextBox2.Text & "','" & user & "');"
-        cmd1 = New OleDb.OleDbCommand(strSql, objConnection)
+        strSql = "INSERT INTO Operazioni (Data,Ora,Testo,Utente) VALUES (?,'" & Now.Hour & ":" & Now.Minute & "','Eliminato la visita in data " & ComboBox2.SelectedItem.ToString.Replace("'", "''") & ", del Cliente: " & TextBox1.Text & " " & TextBox2.Text & "','" & user & "');"
+        cmd1 = NuovoComando(objConnection, strSql)
+        cmd1.Parameters.AddWithValue("?", Now.Date)
         dataAdapter1 = cmd1.ExecuteScalar
         TextBox1.Text = TextBox1.Text.Replace("''", "'")
         TextBox2.Text = TextBox2.Text.Replace("''", "'")
@@ -139,25 +141,23 @@ Partial Public Class SchedaCliente
 
     Private Sub Button22_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button22.Click
         Call Principale.Audio("Click")
-        StampaSchedaCliente.Close()
-        StampaSchedaCliente.MdiParent = Principale
-        StampaSchedaCliente.Show()
+        Apri(Function() If(Remota, CType(zStampaSchedaCliente, Form), StampaSchedaCliente))
     End Sub
     Private Sub stampapraivacy()
         ' With Resume Next, a failing count query does not stop the preview. The header warning is
         ' only a notice, and printing goes ahead either way.
         On Error Resume Next
         Dim referenza As String
-        Dim cmd As OleDb.OleDbCommand
-        Dim data As OleDb.OleDbDataReader
+        Dim cmd As Common.DbCommand
+        Dim data As Common.DbDataReader
         Dim dataAdapter As OleDb.OleDbDataAdapter
         Dim totale As Integer
-        Dim cmd2 As OleDb.OleDbCommand = New OleDb.OleDbCommand
+        Dim cmd2 As Common.DbCommand = objConnection.CreateCommand()
         If objConnection.State = ConnectionState.Closed Then objConnection.Open()
         cmd2.Connection = objConnection
         Dim strSql As String
         strSql = "SELECT count(*) FROM DatiFatture"
-        cmd = New OleDb.OleDbCommand(strSql, objConnection)
+        cmd = NuovoComando(objConnection, strSql)
         data = cmd.ExecuteReader
         data.Read()
         totale = data(0)
@@ -182,16 +182,16 @@ Partial Public Class SchedaCliente
     Private Sub stampapraivacy2()
         On Error Resume Next
         Dim referenza As String
-        Dim cmd As OleDb.OleDbCommand
-        Dim data As OleDb.OleDbDataReader
+        Dim cmd As Common.DbCommand
+        Dim data As Common.DbDataReader
         Dim dataAdapter As OleDb.OleDbDataAdapter
         Dim totale As Integer
-        Dim cmd2 As OleDb.OleDbCommand = New OleDb.OleDbCommand
+        Dim cmd2 As Common.DbCommand = objConnection.CreateCommand()
         If objConnection.State = ConnectionState.Closed Then objConnection.Open()
         cmd2.Connection = objConnection
         Dim strSql As String
         strSql = "SELECT count(*) FROM DatiFatture"
-        cmd = New OleDb.OleDbCommand(strSql, objConnection)
+        cmd = NuovoComando(objConnection, strSql)
         data = cmd.ExecuteReader
         data.Read()
         totale = data(0)
@@ -211,7 +211,7 @@ Partial Public Class SchedaCliente
 
     Private Sub PrintDocument1_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument1.PrintPage
         Dim fnont As New Font("Arial", 10)
-        Dim cmd As OleDb.OleDbCommand = New OleDb.OleDbCommand
+        Dim cmd As Common.DbCommand = objConnection.CreateCommand()
         Dim fontcopyr, fontcopyr2 As Font
         Dim immagine As String
         Dim totale As Integer
@@ -227,8 +227,8 @@ Partial Public Class SchedaCliente
         fontcopyr = New Font("Arial", 9, FontStyle.Bold)
         fontcopyr2 = New Font("Arial", 9, FontStyle.Bold)
         Dim sql As String = "Select * FROM DatiFatture"
-        Dim cmd1 As OleDb.OleDbCommand = New OleDb.OleDbCommand(sql, objConnection)
-        Dim data As OleDb.OleDbDataReader = cmd1.ExecuteReader
+        Dim cmd1 As Common.DbCommand = NuovoComando(objConnection, sql)
+        Dim data As Common.DbDataReader = cmd1.ExecuteReader
         data.Read()
         ' Only the first DatiFatture row is used. Column 10 holds the logo path, and columns 1 to
         ' 9 the letterhead text.
@@ -270,8 +270,8 @@ Partial Public Class SchedaCliente
 
         e.Graphics.DrawString("Egr. Sig. " & TextBox2.Text & " " & TextBox1.Text, fnont, Brushes.Black, 60, 210)
         sql = "SELECT Count(*) FROM Privacy WHERE Cliente=" & ID & ""
-        Dim cmd3 As OleDb.OleDbCommand = New OleDb.OleDbCommand(sql, objConnection)
-        Dim data1 As OleDb.OleDbDataReader = cmd3.ExecuteReader
+        Dim cmd3 As Common.DbCommand = NuovoComando(objConnection, sql)
+        Dim data1 As Common.DbDataReader = cmd3.ExecuteReader
         data1.Read()
         totale = data1(0)
         data1.Close()
@@ -283,8 +283,8 @@ Partial Public Class SchedaCliente
         Else
             ' With several Privacy rows, whichever row the reader returns first is printed.
             sql = "SELECT Data FROM Privacy WHERE Cliente=" & ID & ""
-            Dim cmd4 As OleDb.OleDbCommand = New OleDb.OleDbCommand(sql, objConnection)
-            Dim data4 As OleDb.OleDbDataReader = cmd4.ExecuteReader
+            Dim cmd4 As Common.DbCommand = NuovoComando(objConnection, sql)
+            Dim data4 As Common.DbDataReader = cmd4.ExecuteReader
             data4.Read()
             e.Graphics.DrawString(smin & " " & data4(0).ToString.Substring(0, 10), fnont, Brushes.Black, 60, 550)
             data4.Close()
@@ -296,18 +296,13 @@ Partial Public Class SchedaCliente
         Call Principale.Audio("Click")
 
         If objConnection.State = ConnectionState.Closed Then objConnection.Open()
-        Dim cmd As OleDb.OleDbCommand
-        Dim drLettore As OleDb.OleDbDataReader
+        Dim cmd As Common.DbCommand
+        Dim drLettore As Common.DbDataReader
         Dim strSql As String
         Dim QuantitaFirma As Integer
-        ' Only signatures with DataScadenza today or later count. The # delimiters make this an
-        ' Access date literal.
-        strSql = "SELECT count(*) FROM FirmaFacile WHERE IDCliente=" & ID & " AND DataScadenza>=#" & Date.Today & "#"
-        cmd = New OleDb.OleDbCommand(strSql, objConnection)
-        drLettore = cmd.ExecuteReader
-        drLettore.Read()
-        QuantitaFirma = drLettore(0)
-        drLettore.Close()
+        ' Only signatures with DataScadenza today or later count; FirmaFacile keeps them in the
+        ' Access file on both storages.
+        QuantitaFirma = LeggiValore(ConnessioneAccess(), "SELECT count(*) FROM FirmaFacile WHERE IDCliente=@p0 AND DataScadenza>=@p1", ID, Date.Today)
         ' UsaFirmaFacile is set only when a valid signature exists. Otherwise it keeps whatever an
         ' earlier click on this screen left in it.
         If QuantitaFirma > 0 Then
@@ -341,8 +336,8 @@ Partial Public Class SchedaCliente
 
     End Sub
     Private Sub salvaprivacy()
-        Dim cmd As OleDb.OleDbCommand
-        Dim cmd1 As OleDb.OleDbCommand = New OleDb.OleDbCommand
+        Dim cmd As Common.DbCommand
+        Dim cmd1 As Common.DbCommand = objConnection.CreateCommand()
         Dim data As OleDb.OleDbDataAdapter
         Dim data1 As Date
         Dim cur As Date = Date.Today
@@ -350,25 +345,25 @@ Partial Public Class SchedaCliente
         If objConnection.State = ConnectionState.Closed Then objConnection.Open()
         cmd1.Connection = objConnection
         Dim strSql As String
-        ' A new row is inserted every time, so a client can end up with several Privacy rows. The
-        ' date is stored as d/m/yyyy text without padding.
-        strSql = "INSERT INTO Privacy (Cliente,Data) Values (" & ID & ",'" & data1.Day & "/" & data1.Month & "/" & data1.Year & "')"
-        cmd = New OleDb.OleDbCommand(strSql, objConnection)
+        ' A new row is inserted every time, so a client can end up with several Privacy rows.
+        strSql = "INSERT INTO Privacy (Cliente,Data) Values (" & ID & ",?)"
+        cmd = NuovoComando(objConnection, strSql)
+        cmd.Parameters.AddWithValue("?", data1)
         data = cmd.ExecuteScalar
         ' The connection is left open when this method returns.
         If objConnection.State = ConnectionState.Closed Then objConnection.Open()
         CheckBox11.Checked = True
     End Sub
     Private Sub cotrolloprivacy()
-        Dim cmd As OleDb.OleDbCommand
-        Dim cmd1 As OleDb.OleDbCommand = New OleDb.OleDbCommand
-        Dim data As OleDb.OleDbDataReader
+        Dim cmd As Common.DbCommand
+        Dim cmd1 As Common.DbCommand = objConnection.CreateCommand()
+        Dim data As Common.DbDataReader
         Dim totale As Integer
         If objConnection.State = ConnectionState.Closed Then objConnection.Open()
         cmd1.Connection = objConnection
         Dim strSql As String
         strSql = "SELECT Count(*) FROM Privacy WHERE Cliente=" & ID & ""
-        cmd = New OleDb.OleDbCommand(strSql, objConnection)
+        cmd = NuovoComando(objConnection, strSql)
         data = cmd.ExecuteReader
         data.Read()
         totale = data(0)
@@ -420,12 +415,12 @@ Partial Public Class SchedaCliente
         On Error GoTo Err_Handler
 
         If objConnection.State = ConnectionState.Closed Then objConnection.Open()
-        Dim drLettore As OleDb.OleDbDataReader
-        Dim cmd As OleDb.OleDbCommand
+        Dim drLettore As Common.DbDataReader
+        Dim cmd As Common.DbCommand
         Dim strSql As String
         Dim esiste
         strSql = "SELECT count(*) FROM Merce WHERE CODINT=?"
-        cmd = New OleDb.OleDbCommand(strSql, objConnection)
+        cmd = NuovoComando(objConnection, strSql)
         ' OleDb binds parameters by position to the ? markers, so the name given here is not used
         ' for matching.
         cmd.Parameters.AddWithValue("@CODINT", TextBox19.Text)
@@ -437,9 +432,9 @@ Partial Public Class SchedaCliente
         ' result. With duplicate codes, the first row returned fills the fields.
         If esiste > 0 Then
             strSql = "SELECT * FROM Merce WHERE CODINT=?"
-            Dim cmd1 As OleDb.OleDbCommand = New OleDb.OleDbCommand(strSql, objConnection)
+            Dim cmd1 As Common.DbCommand = NuovoComando(objConnection, strSql)
             cmd1.Parameters.AddWithValue("@CODINT", TextBox19.Text)
-            Dim drLettore1 As OleDb.OleDbDataReader = cmd1.ExecuteReader
+            Dim drLettore1 As Common.DbDataReader = cmd1.ExecuteReader
 
             drLettore1.Read()
             ' These column positions depend on the column order of Merce. Adding or moving a

@@ -13,8 +13,8 @@ Partial Public Class SchedaCliente
         If objConnection2.State = ConnectionState.Closed Then
             objConnection2.Open()
         End If
-        Dim objCommand As OleDb.OleDbCommand
-        Dim objDataReader As OleDb.OleDbDataReader
+        Dim objCommand As Common.DbCommand
+        Dim objDataReader As Common.DbDataReader
         Dim strSQL As String
         Dim qta
         strSQL = "SELECT count(*) FROM Listini WHERE CODBAR=?"
@@ -26,8 +26,8 @@ Partial Public Class SchedaCliente
         objDataReader.Close()
         If qta > 0 Then
             strSQL = "SELECT * FROM Listini WHERE CODBAR=?"
-            Dim objCommand3 As OleDb.OleDbCommand
-            Dim objDataReader3 As OleDb.OleDbDataReader
+            Dim objCommand3 As Common.DbCommand
+            Dim objDataReader3 As Common.DbDataReader
             objCommand3 = New OleDb.OleDbCommand(strSQL, objConnection2)
             objCommand3.Parameters.AddWithValue("?", TextBox19.Text)
             objDataReader3 = objCommand3.ExecuteReader
@@ -72,12 +72,12 @@ L0:
         If objConnection.State = ConnectionState.Closed Then
             objConnection.Open()
         End If
-        Dim objCommand As OleDb.OleDbCommand
-        Dim objDataReader As OleDb.OleDbDataReader
+        Dim objCommand As Common.DbCommand
+        Dim objDataReader As Common.DbDataReader
         Dim strSQL As String
         Dim qta
         strSQL = "SELECT count(*) FROM Merce WHERE CODBAR=?"
-        objCommand = New OleDb.OleDbCommand(strSQL, objConnection)
+        objCommand = NuovoComando(objConnection, strSQL)
         objCommand.Parameters.AddWithValue("?", TextBox19.Text)
         objDataReader = objCommand.ExecuteReader
         objDataReader.Read()
@@ -85,9 +85,9 @@ L0:
         objDataReader.Close()
         If qta > 0 Then
             strSQL = "SELECT * FROM Merce WHERE CODBAR=?"
-            Dim objCommand3 As OleDb.OleDbCommand
-            Dim objDataReader3 As OleDb.OleDbDataReader
-            objCommand3 = New OleDb.OleDbCommand(strSQL, objConnection)
+            Dim objCommand3 As Common.DbCommand
+            Dim objDataReader3 As Common.DbDataReader
+            objCommand3 = NuovoComando(objConnection, strSQL)
             objCommand3.Parameters.AddWithValue("?", TextBox19.Text)
             objDataReader3 = objCommand3.ExecuteReader
             objDataReader3.Read()
@@ -254,14 +254,14 @@ L3:
             objConnection.Open()
         End If
 
-        Dim objCommand As OleDb.OleDbCommand
-        Dim objDataReader As OleDb.OleDbDataReader
+        Dim objCommand As Common.DbCommand
+        Dim objDataReader As Common.DbDataReader
         Dim strSQL As String
         Dim qta As Integer
         ' Fatto='N' marks an open entry, so any open Acconto for this client checks CheckBox4. ID
         ' is joined into the SQL as text.
         strSQL = "SELECT count(*) FROM Scadenzario WHERE Cliente=" & ID & " AND Campo2='Acconto' AND Fatto='N'"
-        objCommand = New OleDb.OleDbCommand(strSQL, objConnection)
+        objCommand = NuovoComando(objConnection, strSQL)
         objDataReader = objCommand.ExecuteReader
         objDataReader.Read()
         qta = objDataReader.Item(0)
@@ -285,12 +285,12 @@ L3:
             objConnection.Open()
         End If
 
-        Dim objCommand As OleDb.OleDbCommand
-        Dim objDataReader As OleDb.OleDbDataReader
+        Dim objCommand As Common.DbCommand
+        Dim objDataReader As Common.DbDataReader
         Dim strSQL As String
         Dim qta As Integer
         strSQL = "SELECT count(*) FROM Scadenzario WHERE Cliente=" & ID & " AND Campo2='Rata' AND Fatto='N'"
-        objCommand = New OleDb.OleDbCommand(strSQL, objConnection)
+        objCommand = NuovoComando(objConnection, strSQL)
         objDataReader = objCommand.ExecuteReader
         objDataReader.Read()
         qta = objDataReader.Item(0)
@@ -314,17 +314,15 @@ L3:
             objConnection.Open()
         End If
 
-        Dim objCommand As OleDb.OleDbCommand
-        Dim objDataReader As OleDb.OleDbDataReader
+        Dim objCommand As Common.DbCommand
+        Dim objDataReader As Common.DbDataReader
         Dim strSQL As String
         Dim qta As Integer
-        Dim dataoggi As String
-        ' The date is built month first because a #...# literal in the SQL is read as
-        ' month/day/year. Data< today leaves out entries due today.
-        dataoggi = (Date.Today.Month & "/" & Date.Today.Day & "/" & Date.Today.Year).ToString
+        ' Data< today leaves out entries due today.
         ' Counts open deposits and open instalments together, so either kind checks CheckBox6.
-        strSQL = "SELECT count(*) FROM Scadenzario WHERE Cliente=" & ID & " AND (Campo2='Rata' OR Campo2='Acconto') AND Fatto='N' AND Data<#" & dataoggi & "#"
-        objCommand = New OleDb.OleDbCommand(strSQL, objConnection)
+        strSQL = "SELECT count(*) FROM Scadenzario WHERE Cliente=" & ID & " AND (Campo2='Rata' OR Campo2='Acconto') AND Fatto='N' AND Data<?"
+        objCommand = NuovoComando(objConnection, strSQL)
+        objCommand.Parameters.AddWithValue("?", Date.Today)
         objDataReader = objCommand.ExecuteReader
         objDataReader.Read()
         qta = objDataReader.Item(0)
@@ -345,9 +343,7 @@ L3:
         Principale.Audio("Click")
         ' Closing first disposes the default instance, so the next reference creates a new one
         ' whose Load runs again with current data.
-        SituazionePagamenti.Close()
-        SituazionePagamenti.MdiParent = Principale
-        SituazionePagamenti.Show()
+        Apri(Function() If(Remota, CType(zSituazionePagamenti, Form), SituazionePagamenti))
     End Sub
 
     ''' <summary>
@@ -365,9 +361,7 @@ L3:
 
     Private Sub Button26_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button26.Click
         Principale.Audio("Click")
-        LavorazioniOrdinazioni.Close()
-        LavorazioniOrdinazioni.MdiParent = Principale
-        LavorazioniOrdinazioni.Show()
+        Apri(Function() If(Remota, CType(zLavorazioniOrdinazioni, Form), LavorazioniOrdinazioni))
     End Sub
 
     Private Sub controlloLavorazioni()
@@ -376,12 +370,12 @@ L3:
             objConnection.Open()
         End If
 
-        Dim objCommand As OleDb.OleDbCommand
-        Dim objDataReader As OleDb.OleDbDataReader
+        Dim objCommand As Common.DbCommand
+        Dim objDataReader As Common.DbDataReader
         Dim strSQL As String
         Dim qta As Integer
         strSQL = "SELECT count(*) FROM Scadenzario WHERE Cliente=" & ID & " AND Campo2='Lavorazione' AND Fatto='N'"
-        objCommand = New OleDb.OleDbCommand(strSQL, objConnection)
+        objCommand = NuovoComando(objConnection, strSQL)
         objDataReader = objCommand.ExecuteReader
         objDataReader.Read()
         qta = objDataReader.Item(0)
@@ -405,12 +399,12 @@ L3:
             objConnection.Open()
         End If
 
-        Dim objCommand As OleDb.OleDbCommand
-        Dim objDataReader As OleDb.OleDbDataReader
+        Dim objCommand As Common.DbCommand
+        Dim objDataReader As Common.DbDataReader
         Dim strSQL As String
         Dim qta As Integer
         strSQL = "SELECT count(*) FROM Scadenzario WHERE Cliente=" & ID & " AND Campo2='Ordinazione' AND Fatto='N'"
-        objCommand = New OleDb.OleDbCommand(strSQL, objConnection)
+        objCommand = NuovoComando(objConnection, strSQL)
         objDataReader = objCommand.ExecuteReader
         objDataReader.Read()
         qta = objDataReader.Item(0)
@@ -432,9 +426,7 @@ L3:
         Principale.Audio("Click")
 
         If ComboBox3.Text <> "" And TextBox47.Text <> "" Then
-            DettagliLenteDX.Close()
-            DettagliLenteDX.MdiParent = Principale
-            DettagliLenteDX.Show()
+            Apri(Function() If(Remota, CType(zDettagliLenteDX, Form), DettagliLenteDX))
         ElseIf ComboBox1.Text = "" And TextBox47.Text = "" Then
             MsgBox("Nessuna lente selezionata.", MsgBoxStyle.Exclamation)
         Else
@@ -450,9 +442,7 @@ L3:
     Private Sub Button29_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button29.Click
         Principale.Audio("Click")
         If ComboBox1.Text <> "" And TextBox46.Text <> "" Then
-            DettagliMontatura.Close()
-            DettagliMontatura.MdiParent = Principale
-            DettagliMontatura.Show()
+            Apri(Function() If(Remota, CType(zDettagliMontatura, Form), DettagliMontatura))
         ElseIf ComboBox1.Text = "" And TextBox46.Text = "" Then
             MsgBox("Nessuna montatura selezionata.", MsgBoxStyle.Exclamation)
         Else
@@ -468,9 +458,7 @@ L3:
     Private Sub Button28_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button28.Click
         Principale.Audio("Click")
         If ComboBox4.Text <> "" And TextBox48.Text <> "" Then
-            DettagliLenteDS.Close()
-            DettagliLenteDS.MdiParent = Principale
-            DettagliLenteDS.Show()
+            Apri(Function() If(Remota, CType(zDettagliLenteDS, Form), DettagliLenteDS))
 
         ElseIf ComboBox1.Text = "" And TextBox48.Text = "" Then
             MsgBox("Nessuna lente selezionata.", MsgBoxStyle.Exclamation)
@@ -486,9 +474,7 @@ L3:
 
     Private Sub Button23_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button23.Click
         Principale.Audio("Click")
-        StampaConformita.Close()
-        StampaConformita.MdiParent = Principale
-        StampaConformita.Show()
+        Apri(Function() If(Remota, CType(zStampaConformita, Form), StampaConformita))
     End Sub
 
     Private Sub Button30_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button30.Click
@@ -528,15 +514,17 @@ L3:
     End Sub
 
     Private Sub Scheda21Punti()
+        ' The modules' activation is the program's own, in the Access file, as Principale reads it.
+        Dim objConnection As Common.DbConnection = ConnessioneAccess()
         If objConnection.State = ConnectionState.Closed Then
             objConnection.Open()
         End If
-        Dim objCommand As OleDb.OleDbCommand
-        Dim objDataReader As OleDb.OleDbDataReader
+        Dim objCommand As Common.DbCommand
+        Dim objDataReader As Common.DbDataReader
         Dim strSQL As String
         Dim qta As Integer
         strSQL = "SELECT Count(*) FROM Table19 WHERE (CODICE='21P' AND CampoA1='S')"
-        objCommand = New OleDb.OleDbCommand(strSQL, objConnection)
+        objCommand = NuovoComando(objConnection, strSQL)
         objDataReader = objCommand.ExecuteReader
         objDataReader.Read()
         qta = objDataReader.Item(0)
@@ -557,24 +545,25 @@ L3:
     End Sub
 
     Private Sub ModuloFidelity()
+        Dim objConnection As Common.DbConnection = ConnessioneAccess()
         If objConnection.State = ConnectionState.Closed Then
             objConnection.Open()
         End If
-        Dim objCommand As OleDb.OleDbCommand
-        Dim objCommand2 As OleDb.OleDbCommand
-        Dim objDataReader As OleDb.OleDbDataReader
-        Dim objDataReader2 As OleDb.OleDbDataReader
+        Dim objCommand As Common.DbCommand
+        Dim objCommand2 As Common.DbCommand
+        Dim objDataReader As Common.DbDataReader
+        Dim objDataReader2 As Common.DbDataReader
         Dim strSQL As String
         Dim qta As Integer
         Dim sblocco As String
         strSQL = "SELECT Sblocco FROM DatiSoftware WHERE ID=0"
-        objCommand2 = New OleDb.OleDbCommand(strSQL, objConnection)
+        objCommand2 = NuovoComando(objConnection, strSQL)
         objDataReader2 = objCommand2.ExecuteReader
         objDataReader2.Read()
         sblocco = objDataReader2.Item(0)
         objDataReader2.Close()
         strSQL = "SELECT Count(*) FROM Table19 WHERE (CODICE='TF' AND CampoA1='C') and Note2=?"
-        objCommand = New OleDb.OleDbCommand(strSQL, objConnection)
+        objCommand = NuovoComando(objConnection, strSQL)
         objCommand.Parameters.AddWithValue("?", sblocco & "X1X")
         objDataReader = objCommand.ExecuteReader
         objDataReader.Read()
@@ -602,8 +591,8 @@ L3:
     ''' </summary>
     Private Sub generaTessera()
         On Error Resume Next
-        Dim objCommand2 As OleDb.OleDbCommand
-        Dim objDataReader2 As OleDb.OleDbDataReader
+        Dim objCommand2 As Common.DbCommand
+        Dim objDataReader2 As Common.DbDataReader
         Dim strSQL As String
         Dim qtaTfid As Object
         Dim sbloccoTfid As Long = 1100000000000
@@ -620,16 +609,16 @@ L3:
             objConnection.Open()
         End If
         strSQL = "SELECT count(*) FROM TessereFidelity"
-        objCommand2 = New OleDb.OleDbCommand(strSQL, objConnection)
+        objCommand2 = NuovoComando(objConnection, strSQL)
         objDataReader2 = objCommand2.ExecuteReader
         objDataReader2.Read()
         qtaTfid = objDataReader2.Item(0)
         objDataReader2.Close()
         If qtaTfid > 0 Then
             strSQL = "SELECT MAX(Codice) FROM TessereFidelity"
-            Dim objCommand15 As OleDb.OleDbCommand
-            Dim objDataReader15 As OleDb.OleDbDataReader
-            objCommand15 = New OleDb.OleDbCommand(strSQL, objConnection)
+            Dim objCommand15 As Common.DbCommand
+            Dim objDataReader15 As Common.DbDataReader
+            objCommand15 = NuovoComando(objConnection, strSQL)
             objDataReader15 = objCommand15.ExecuteReader
             objDataReader15.Read()
             sbloccoTfid = objDataReader15(0)
@@ -687,12 +676,12 @@ L3Tfid:
         If objConnection.State = ConnectionState.Closed Then
             objConnection.Open()
         End If
-        Dim objCommand As OleDb.OleDbCommand
-        Dim objDataReader As OleDb.OleDbDataReader
+        Dim objCommand As Common.DbCommand
+        Dim objDataReader As Common.DbDataReader
         Dim strSQL As String
         Dim qta
         strSQL = "SELECT count(*) FROM TessereFidelity WHERE Codice=?"
-        objCommand = New OleDb.OleDbCommand(strSQL, objConnection)
+        objCommand = NuovoComando(objConnection, strSQL)
         objCommand.Parameters.AddWithValue("?", "" & numero)
         objDataReader = objCommand.ExecuteReader
         objDataReader.Read()

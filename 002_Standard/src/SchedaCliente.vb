@@ -283,7 +283,7 @@ Partial Public Class SchedaCliente
     ''' WithEvents their StateChange and InfoMessage events cannot be handled through Handles
     ''' clauses.
     ''' </summary>
-    Dim objConnection As New System.Data.OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Principale.TextBox5.Text & ";Persist Security Info=False")
+    Dim objConnection As Common.DbConnection = Connessione()
     ' The price lists (Listini) read by the frame lookup are in Upgrade.mdb.
     Dim objConnection2 As New System.Data.OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Application.StartupPath & "\Upgrade.mdb;Persist Security Info=False")
     ''' <summary>
@@ -327,4 +327,27 @@ Partial Public Class SchedaCliente
     ''' the old value.
     ''' </summary>
     Dim PaginaPFF As Integer
+
+    ' True in zSchedaCliente, the card on the MySQL server (iAnagrafica): its data are there, and the
+    ' forms it opens are their z twins.
+    Protected Overridable ReadOnly Property Remota() As Boolean
+        Get
+            Return False
+        End Get
+    End Property
+
+    ' A new connection on the card's storage.
+    Friend Function Connessione() As Common.DbConnection
+        Return If(Remota, ConnessioneMySql(), ConnessioneAccess())
+    End Function
+
+    ' The card last opened, SchedaCliente or zSchedaCliente: the forms it opens read their client there.
+    Friend Shared Aperta As SchedaCliente
+
+    ' A form of the card opened afresh as Principale's child.
+    Private Sub Apri(ByVal Modulo As Func(Of Form))
+        Modulo().Close()
+        Modulo().MdiParent = Principale
+        Modulo().Show()
+    End Sub
 End Class

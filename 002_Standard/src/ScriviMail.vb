@@ -1,4 +1,3 @@
-Imports System.Data.OleDb
 Imports System.Net.Mail
 
 ''' <summary>
@@ -8,7 +7,9 @@ Imports System.Net.Mail
 ''' </summary>
 Public Class ScriviMail
 
-    Dim objConnection As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Principale.TextBox5.Text & ";Persist Security Info=False")
+    ' The client card that opened the form (zSchedaCliente on the MySQL server).
+    Private ReadOnly SchedaCliente As SchedaCliente = Global.Standard.SchedaCliente.Aperta
+    Dim objConnection As Common.DbConnection = SchedaCliente.Connessione()
     Dim SMTP As String
 
     Private Declare Function InternetGetConnectedState Lib "wininet.dll" (ByRef Description As Integer, ByVal ReservedValue As Integer) As Boolean
@@ -16,15 +17,15 @@ Public Class ScriviMail
     Private Sub ScriviMail_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         riempicampimittente()
         If objConnection.State = ConnectionState.Closed Then objConnection.Open()
-        Dim Comando As New OleDbCommand("SELECT * FROM Anagrafica WHERE ID=?", objConnection)
+        Dim Comando = NuovoComando(objConnection, "SELECT * FROM Anagrafica WHERE ID=?")
         Comando.Parameters.AddWithValue("?", CInt(SchedaCliente.TextBox35.Text))
-        Dim Lettore As OleDbDataReader = Comando.ExecuteReader()
+        Dim Lettore As Common.DbDataReader = Comando.ExecuteReader()
         Lettore.Read()
         TextBox4.Text = Lettore(18).ToString
         If TextBox4.Text = "" Then TextBox4.Text = Lettore(19).ToString
         TextBox5.Text = Lettore(2).ToString & " " & Lettore(3).ToString
         Lettore.Close()
-        Dim Server As Object = New OleDbCommand("SELECT SMTP FROM SMTP WHERE ID=0", objConnection).ExecuteScalar()
+        Dim Server As Object = NuovoComando(objConnection, "SELECT SMTP FROM SMTP WHERE ID=0").ExecuteScalar()
         SMTP = If(Server Is Nothing, "out.alice.it", Server.ToString)
         If objConnection.State = ConnectionState.Open Then objConnection.Close()
         ComboBox1.SelectedIndex = 1
@@ -34,7 +35,7 @@ Public Class ScriviMail
     ' The shop's name and address, from DatiMail (ID 0).
     Private Sub riempicampimittente()
         If objConnection.State = ConnectionState.Closed Then objConnection.Open()
-        Dim Lettore As OleDbDataReader = New OleDbCommand("SELECT * FROM DatiMail WHERE ID=0", objConnection).ExecuteReader()
+        Dim Lettore As Common.DbDataReader = NuovoComando(objConnection, "SELECT * FROM DatiMail WHERE ID=0").ExecuteReader()
         If Lettore.Read() Then
             TextBox1.Text = Lettore(2).ToString
             TextBox2.Text = Lettore(1).ToString
@@ -64,8 +65,8 @@ Public Class ScriviMail
         Call New SmtpClient(SMTP).Send(Mail)
         Mail.Dispose()
         If objConnection.State = ConnectionState.Closed Then objConnection.Open()
-        Dim Comando As New OleDbCommand("INSERT INTO Operazioni (Data,Ora,Testo,Utente) VALUES (?,?,?,?)", objConnection)
-        Comando.Parameters.AddWithValue("?", CStr(Now.Date))
+        Dim Comando = NuovoComando(objConnection, "INSERT INTO Operazioni (Data,Ora,Testo,Utente) VALUES (?,?,?,?)")
+        Comando.Parameters.AddWithValue("?", Now.Date)
         Comando.Parameters.AddWithValue("?", Now.Hour & ":" & Now.Minute)
         Comando.Parameters.AddWithValue("?", "Inviata Mail a " & TextBox4.Text)
         Comando.Parameters.AddWithValue("?", Principale.TextBox6.Text)

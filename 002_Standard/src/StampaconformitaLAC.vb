@@ -1,4 +1,3 @@
-Imports System.Data.OleDb
 Imports System.Drawing.Printing
 
 ''' <summary>
@@ -8,7 +7,9 @@ Imports System.Drawing.Printing
 ''' </summary>
 Public Class StampaconformitaLAC
 
-    Dim objConnection As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Principale.TextBox5.Text & ";Persist Security Info=False")
+    ' The client card that opened the form (zSchedaCliente on the MySQL server).
+    Private ReadOnly SchedaCliente As SchedaCliente = Global.Standard.SchedaCliente.Aperta
+    Dim objConnection As Common.DbConnection = SchedaCliente.Connessione()
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         Principale.Audio("Click")
@@ -27,7 +28,7 @@ Public Class StampaconformitaLAC
         Dim Grassetto As New Font("Arial", 11, FontStyle.Bold)
         e.Graphics.DrawImage(ArcImg.PictureBox6.Image, 10, 50, 800, 1100)
         If objConnection.State = ConnectionState.Closed Then objConnection.Open()
-        Dim Lettore As OleDbDataReader = New OleDbCommand("SELECT * FROM DatiFatture", objConnection).ExecuteReader()
+        Dim Lettore As Common.DbDataReader = NuovoComando(objConnection, "SELECT * FROM DatiFatture").ExecuteReader()
         If Lettore.Read() Then
             e.Graphics.DrawString(Lettore(1).ToString, Grassetto, Brushes.Black, 270, 35)
             e.Graphics.DrawString(Lettore(2).ToString & " N° " & Lettore(3).ToString & " " & Lettore(5).ToString, Grassetto, Brushes.Black, 270, 55)

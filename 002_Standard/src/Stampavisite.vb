@@ -4,11 +4,12 @@
 ''' is drawn, from the open SchedaCliente form and the database.
 ''' </summary>
 Public Class Stampavisite
+    ' The client card that opened the form (zSchedaCliente on the MySQL server).
+    Private ReadOnly SchedaCliente As SchedaCliente = Global.Standard.SchedaCliente.Aperta
     ''' <summary>
-    ''' The database path is taken from Principale.TextBox5 once, when the form is constructed. A
-    ''' later change to that box is not seen by this instance.
+    ''' The card's storage, taken once, when the form is constructed.
     ''' </summary>
-    Dim objConnection As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Principale.TextBox5.Text & ";Persist Security Info=False")
+    Dim objConnection As Common.DbConnection = SchedaCliente.Connessione()
     Dim VisitaID As Integer
 
     Private Sub Stampavisite_Load(sender As Object, e As EventArgs) Handles MyBase.Load
@@ -98,7 +99,7 @@ Public Class Stampavisite
 
         Dim NomeCamp As String
 
-        Dim myCommand As New OleDb.OleDbCommand
+        Dim myCommand = objConnection.CreateCommand()
         ' The connection is opened only if closed and is closed again at the end of the handler.
         ' Each page render stands alone.
         If objConnection.State = ConnectionState.Closed Then objConnection.Open()
@@ -117,8 +118,8 @@ Public Class Stampavisite
             ' Counting first avoids reading from an empty DatiFatture table. With no rows the shop
             ' header is skipped entirely.
             Dim Sql As String = "Select count(*) FROM DatiFatture"
-            Dim myCommand0 As OleDb.OleDbCommand = New OleDb.OleDbCommand(Sql, objConnection)
-            Dim myReader1 As OleDb.OleDbDataReader
+            Dim myCommand0 As Common.DbCommand = NuovoComando(objConnection, Sql)
+            Dim myReader1 As Common.DbDataReader
             myReader1 = myCommand0.ExecuteReader()
             myReader1.Read()
             Dim num As Integer = myReader1(0)
@@ -127,8 +128,8 @@ Public Class Stampavisite
                 ' Only the first row of DatiFatture is used. Columns 1 to 9 are header text and
                 ' column 10 is a logo file path.
                 Sql = "Select * FROM DatiFatture"
-                Dim myCommand3 As OleDb.OleDbCommand = New OleDb.OleDbCommand(Sql, objConnection)
-                Dim myReader3 As OleDb.OleDbDataReader
+                Dim myCommand3 As Common.DbCommand = NuovoComando(objConnection, Sql)
+                Dim myReader3 As Common.DbDataReader
                 myReader3 = myCommand3.ExecuteReader()
                 myReader3.Read()
                 Dim PathImmagine As String = myReader3(10)
@@ -189,8 +190,8 @@ Public Class Stampavisite
         ' skipped and clienteID stays 0.
         Dim clienteID As Integer = Int(SchedaCliente.TextBox35.Text)
         Dim Sql2 = "SELECT * FROM Anagrafica WHERE ID=" & clienteID & ""
-        Dim myCommand2 As OleDb.OleDbCommand = New OleDb.OleDbCommand(Sql2, objConnection)
-        Dim myReader2 As OleDb.OleDbDataReader
+        Dim myCommand2 As Common.DbCommand = NuovoComando(objConnection, Sql2)
+        Dim myReader2 As Common.DbDataReader
         myReader2 = myCommand2.ExecuteReader()
         myReader2.Read()
 
@@ -375,7 +376,7 @@ Public Class Stampavisite
 
         Dim NomeCamp As String
 
-        Dim myCommand As New OleDb.OleDbCommand
+        Dim myCommand = objConnection.CreateCommand()
         If objConnection.State = ConnectionState.Closed Then objConnection.Open()
         myCommand.Connection = objConnection
 
@@ -392,8 +393,8 @@ Public Class Stampavisite
             ' This branch has no row count before the read. If DatiFatture is empty, each header
             ' statement fails and is skipped, and no header is printed.
             Dim Sql As String = "Select * FROM DatiFatture"
-            Dim myCommand3 As OleDb.OleDbCommand = New OleDb.OleDbCommand(Sql, objConnection)
-            Dim myReader3 As OleDb.OleDbDataReader
+            Dim myCommand3 As Common.DbCommand = NuovoComando(objConnection, Sql)
+            Dim myReader3 As Common.DbDataReader
             myReader3 = myCommand3.ExecuteReader()
             myReader3.Read()
             Dim PathImmagine As String = myReader3(10)
@@ -448,8 +449,8 @@ Public Class Stampavisite
         Dim clienteID As Integer = Int(SchedaCliente.TextBox35.Text)
 
         Dim Sql2 = "SELECT * FROM Anagrafica WHERE ID=" & clienteID & ""
-        Dim myCommand2 As OleDb.OleDbCommand = New OleDb.OleDbCommand(Sql2, objConnection)
-        Dim myReader2 As OleDb.OleDbDataReader
+        Dim myCommand2 As Common.DbCommand = NuovoComando(objConnection, Sql2)
+        Dim myReader2 As Common.DbDataReader
         myReader2 = myCommand2.ExecuteReader()
         myReader2.Read()
 

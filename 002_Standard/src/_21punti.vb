@@ -1,12 +1,12 @@
-Imports System.Data.OleDb
-
 ''' <summary>
 ''' The 21-point exam of the client of the card (Scheda21Punti, one row a client: CampoA1 the
 ''' client, CampoA2 the date, CampoA3 to CampoA23 the 21 points, CampoA24 to CampoA27 the notes).
 ''' </summary>
 Public Class _21punti
 
-    Dim objConnection As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Principale.TextBox5.Text & ";Persist Security Info=False")
+    ' The client card that opened the form (zSchedaCliente on the MySQL server).
+    Private ReadOnly SchedaCliente As SchedaCliente = Global.Standard.SchedaCliente.Aperta
+    Dim objConnection As Common.DbConnection = SchedaCliente.Connessione()
     Dim IDCliente As String
 
     ' The points' boxes, from the first.
@@ -20,9 +20,9 @@ Public Class _21punti
         IDCliente = SchedaCliente.TextBox35.Text
         TextBox1.Text = SchedaCliente.TextBox1.Text & " " & SchedaCliente.TextBox2.Text
         If objConnection.State = ConnectionState.Closed Then objConnection.Open()
-        Dim Comando As New OleDbCommand("SELECT * FROM Scheda21Punti WHERE CampoA1=?", objConnection)
+        Dim Comando = NuovoComando(objConnection, "SELECT * FROM Scheda21Punti WHERE CampoA1=?")
         Comando.Parameters.AddWithValue("?", IDCliente)
-        Dim Lettore As OleDbDataReader = Comando.ExecuteReader()
+        Dim Lettore As Common.DbDataReader = Comando.ExecuteReader()
         If Lettore.Read() Then
             If IsDate(Lettore(2)) Then DateTimePicker1.Value = CDate(Lettore(2))
             For i As Integer = 0 To 20
@@ -49,13 +49,13 @@ Public Class _21punti
             Campi.Add("CampoA" & i)
         Next
         If objConnection.State = ConnectionState.Closed Then objConnection.Open()
-        Dim Conta As New OleDbCommand("SELECT count(*) FROM Scheda21Punti WHERE CampoA1=?", objConnection)
+        Dim Conta = NuovoComando(objConnection, "SELECT count(*) FROM Scheda21Punti WHERE CampoA1=?")
         Conta.Parameters.AddWithValue("?", IDCliente)
-        Dim Comando As OleDbCommand
+        Dim Comando As Common.DbCommand
         If CInt(Conta.ExecuteScalar()) > 0 Then
-            Comando = New OleDbCommand("UPDATE Scheda21Punti SET " & String.Join("=?,", Campi) & "=? WHERE CampoA1=?", objConnection)
+            Comando = NuovoComando(objConnection, "UPDATE Scheda21Punti SET " & String.Join("=?,", Campi) & "=? WHERE CampoA1=?")
         Else
-            Comando = New OleDbCommand("INSERT INTO Scheda21Punti (" & String.Join(",", Campi) & ",CampoA1) VALUES (" & String.Join(",", Valori.ConvertAll(Function(v) "?")) & ")", objConnection)
+            Comando = NuovoComando(objConnection, "INSERT INTO Scheda21Punti (" & String.Join(",", Campi) & ",CampoA1) VALUES (" & String.Join(",", Valori.ConvertAll(Function(v) "?")) & ")")
         End If
         For Each Valore As Object In Valori
             Comando.Parameters.AddWithValue("?", Valore)

@@ -533,6 +533,7 @@ errorHandler:
 
         'Se non ho cliccato sull'intestazione delle colonne
         If e.RowIndex <> -1 Then
+            aprischeda()
         End If
 
     End Sub
@@ -544,8 +545,11 @@ errorHandler:
         ' The type text in column 1 chooses which detail form is shown as a child of Principale.
         Select Case CStr(DataGridView4.Item(1, DataGridView4.CurrentRow.Index).Value)
             Case "CLIENTE"
-                SchedaCliente.MdiParent = Principale
-                SchedaCliente.Show()
+                ' The card takes its client from the phone book's current row.
+                Principale.TextSchedaCli.Text = "6"
+                zSchedaCliente.Close()
+                zSchedaCliente.MdiParent = Principale
+                zSchedaCliente.Show()
             Case "FORNITORE"
                 SchedaFornitore.MdiParent = Principale
                 SchedaFornitore.Show()

@@ -303,14 +303,14 @@ Partial Public Class zStampabusta
             MsgBox("Nessun Cliente Selezionato!", MsgBoxStyle.Exclamation)
         End If
 
-        ' Flipping the box, rather than setting a value, raises CheckedChanged on SchedaCliente
+        ' Flipping the box, rather than setting a value, raises CheckedChanged on zSchedaCliente
         ' every time. This block runs even when the save was refused above. Any error from the
         ' other form is swallowed.
         Try
-            If SchedaCliente.CheckBox7.Checked = False Then
-                SchedaCliente.CheckBox7.Checked = True
+            If zSchedaCliente.CheckBox7.Checked = False Then
+                zSchedaCliente.CheckBox7.Checked = True
             Else
-                SchedaCliente.CheckBox7.Checked = False
+                zSchedaCliente.CheckBox7.Checked = False
             End If
         Catch ex As Exception
 
@@ -563,10 +563,10 @@ Partial Public Class zStampabusta
         modifica()
         riempilista()
         Try
-            If SchedaCliente.CheckBox7.Checked = False Then
-                SchedaCliente.CheckBox7.Checked = True
+            If zSchedaCliente.CheckBox7.Checked = False Then
+                zSchedaCliente.CheckBox7.Checked = True
             Else
-                SchedaCliente.CheckBox7.Checked = False
+                zSchedaCliente.CheckBox7.Checked = False
             End If
         Catch ex As Exception
 

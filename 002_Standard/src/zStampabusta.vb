@@ -61,17 +61,17 @@ Partial Public Class zStampabusta
                 Me.TextBox2.Text = "0"
             End Try
             ' Empty values on the customer card become "0", so the boxes never start empty.
-            If SchedaCliente.TextBox46.Text <> "" Then
+            If zSchedaCliente.TextBox46.Text <> "" Then
                 Me.TextBox12.Text = zSchedaCliente.TextBox46.Text
             Else
                 Me.TextBox12.Text = "0"
             End If
-            If SchedaCliente.TextBox47.Text <> "" Then
+            If zSchedaCliente.TextBox47.Text <> "" Then
                 Me.TextBox4.Text = zSchedaCliente.TextBox47.Text
             Else
                 Me.TextBox4.Text = "0"
             End If
-            If SchedaCliente.TextBox48.Text <> "" Then
+            If zSchedaCliente.TextBox48.Text <> "" Then
                 Me.TextBox5.Text = zSchedaCliente.TextBox48.Text
             Else
                 Me.TextBox5.Text = "0"
@@ -82,7 +82,7 @@ Partial Public Class zStampabusta
             Me.Button6.Visible = False
             Me.ComboBox1.Enabled = False
             ' The selected option follows the customer card's RadioButton4.
-            If SchedaCliente.RadioButton4.Checked = True Then
+            If zSchedaCliente.RadioButton4.Checked = True Then
                 Me.RadioButton6.Checked = True
             Else
                 Me.RadioButton7.Checked = True
@@ -145,9 +145,12 @@ Partial Public Class zStampabusta
             query = query & "Data02,Data03,Data04,CampoA6"
             query = query & " FROM Table08 WHERE CODICE='Buste'" & queryCliente
             Dim myCommand1 As MySqlCommand
-            Dim reader As MySqlDataReader
+            Dim reader As Common.DbDataReader
             myCommand1 = New MySqlCommand(query, objConnection)
-            reader = myCommand1.ExecuteReader()
+            ' The envelopes are read whole first: recuperaDati runs its queries on the same connection.
+            Dim Buste As New DataTable
+            Buste.Load(myCommand1.ExecuteReader())
+            reader = Buste.CreateDataReader()
 
             Dim g As Integer
             For g = 0 To c - 1

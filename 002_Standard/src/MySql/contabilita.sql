@@ -505,6 +505,7 @@ CREATE TABLE IF NOT EXISTS `IntestazionePreventivi` (
   `Logo`    VARCHAR(255)
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
 
+-- With the columns the Access upgrade adds after NOTE4, in its order (zSchedaCliente writes them).
 CREATE TABLE IF NOT EXISTS `LentineScheda` (
   `ID`          INT NOT NULL AUTO_INCREMENT PRIMARY KEY,
   `Cliente`     INT,
@@ -527,7 +528,13 @@ CREATE TABLE IF NOT EXISTS `LentineScheda` (
   `NOTE1`       VARCHAR(255),
   `NOTE2`       VARCHAR(255),
   `NOTE3`       VARCHAR(255),
-  `NOTE4`       VARCHAR(255)
+  `NOTE4`       VARCHAR(255),
+  `MaterialeD`  VARCHAR(255) DEFAULT '',
+  `MaterialeS`  VARCHAR(255) DEFAULT '',
+  `ADDizionaleD` VARCHAR(255),
+  `ADDizionaleS` VARCHAR(255),
+  `BarcodeDX`   VARCHAR(255),
+  `BarcodeSX`   VARCHAR(255)
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
 
 CREATE TABLE IF NOT EXISTS `LentiOcchialiDX` (
@@ -830,7 +837,8 @@ CREATE TABLE IF NOT EXISTS `Utente2` (
   `Nome` VARCHAR(255)
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
 
--- Read by position on the Access twin: 9-23 and 24-38 the two eyes (rows L, M, V of five), 39-42 notes.
+-- Read by position (SchedaCliente, zSchedaCliente): 9-23 and 24-38 the two eyes (rows L, M, V of five), 39-42
+-- notes, 60 DataControllo, 61 Sistema, 62 OcchioDominante (the Access upgrade's columns, in its order).
 CREATE TABLE IF NOT EXISTS `Visite` (
   `ID`          INT NOT NULL AUTO_INCREMENT PRIMARY KEY,
   `Cliente`     INT,
@@ -891,7 +899,10 @@ CREATE TABLE IF NOT EXISTS `Visite` (
   `DIDV`        VARCHAR(255),
   `DISL`        VARCHAR(255),
   `DISM`        VARCHAR(255),
-  `DISV`        VARCHAR(255)
+  `DISV`        VARCHAR(255),
+  `DataControllo` DATE,
+  `Sistema`     VARCHAR(255),
+  `OcchioDominante` INT
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
 
 -- Volantini offers: the forms read all 23 columns by position; the server-side upgrade has no step for it.
