@@ -71,7 +71,7 @@ Public Class Documenti
                           Elimina(principale, "CancellaToolStripMenuItem", If(remota, "zDelDDT", "DelDDT"), "Bianchi")
                           Assert.AreEqual({"Eliminare il DDT N°1 dell'anno " & Now.Year & " ?", "DDT eliminato"}, messaggi.ToArray())
                       End Sub)
-        Assert.AreEqual("0|0|0", Leggi(remota, "SELECT (SELECT count(*) FROM DDT),(SELECT count(*) FROM ContenutoDDT),(SELECT count(*) FROM Table02)"))
+        Vuote(remota, "DDT", "ContenutoDDT", "ClienteDDT", "IntestazioneDDT", "Table02")
     End Sub
 
     <Test>
@@ -180,7 +180,7 @@ Public Class Documenti
                           Elimina(principale, "ToolStripMenuItem44", If(remota, "zDelPreventivo", "DelPreventivo"), "Rossi")
                           Assert.AreEqual({"Eliminare il preventivo N°1 dell'anno " & Now.Year & " ?", "Preventivo eliminato"}, messaggi.ToArray())
                       End Sub)
-        Assert.AreEqual("0|0", Leggi(remota, "SELECT (SELECT count(*) FROM Preventivi),(SELECT count(*) FROM ContenutoPreventivo)"))
+        Vuote(remota, "Preventivi", "ContenutoPreventivo", "ClientePreventivo", "IntestazionePreventivi", "IvaPreventivi", "Table01")
     End Sub
 
     <Test>
@@ -265,7 +265,7 @@ Public Class Documenti
                           Elimina(principale, "ToolStripMenuItem59", If(remota, "zDelOrdinazione", "DelOrdinazione"), "Bianchi")
                           Assert.AreEqual({"Eliminare l'ordinazione N°1 dell'anno " & Now.Year & " ?", "Ordinazione eliminata"}, messaggi.ToArray())
                       End Sub)
-        Assert.AreEqual("0|0", Leggi(remota, "SELECT (SELECT count(*) FROM Ordinazioni),(SELECT count(*) FROM ContenutoOrdinazione)"))
+        Vuote(remota, "Ordinazioni", "ContenutoOrdinazione", "ClienteOrdinazione", "IntestazioneOrdinazione", "IvaOrdinazioni", "MerceOrdinata", "Table01")
     End Sub
 
     <Test>
@@ -444,6 +444,13 @@ Public Class Documenti
         Clic(documento, "Button6")
         Return documento
     End Function
+
+    ' Each table named holds no rows: the document is gone from every table its emit writes.
+    Private Shared Sub Vuote(ByVal remota As Boolean, ByVal ParamArray tabelle As String())
+        For Each tabella As String In tabelle
+            Assert.AreEqual("0", Leggi(remota, "SELECT count(*) FROM " & tabella), tabella)
+        Next
+    End Sub
 
     ' The rows that sql gives on the Access file, or on the remote database where remota, as
     ' sqlite3 prints them (fields joined by |, rows by line feeds).

@@ -298,6 +298,10 @@ errore:
             sSQL = "DELETE FROM DDT WHERE ID=" & IdDDT & ""
             Dim Command3 = New OleDbCommand(sSQL, objConnection)
             Dim Reader3 As OleDbDataAdapter = Command3.ExecuteScalar()
+            ' The document's client and header go with it.
+            For Each tabella As String In {"ClienteDDT WHERE Fattura", "IntestazioneDDT WHERE Fattura"}
+                Principale.EseguiFatture(objConnection, "DELETE FROM " & tabella & "=@p0", IdDDT)
+            Next
             Dim NumRighe As Integer
             ' CampoA1 is compared as quoted text, so IdDDT is matched as a string, not as a
             ' number.

@@ -243,6 +243,10 @@ L0:
             sql = "DELETE FROM Ordinazioni WHERE ID=" & numfattura & ""
             Dim objcommandb2 As New OleDbCommand(sql, objConnection)
             Dim readerb2 As OleDbDataAdapter = objcommandb2.ExecuteScalar
+            ' The order's client, header, VAT rates and ordered goods go with it.
+            For Each tabella As String In {"ClienteOrdinazione WHERE Fattura", "IntestazioneOrdinazione WHERE Fattura", "IvaOrdinazioni WHERE IDFattura", "MerceOrdinata WHERE IDOrdinazione"}
+                Principale.EseguiFatture(objConnection, "DELETE FROM " & tabella & "=@p0", numfattura)
+            Next
             ' CampoA3 is compared as text, so the numeric ID is quoted here and in the DELETE
             ' below.
             sql = "SELECT count(CampoA4) FROM Table01 WHERE CampoA3='" & numfattura & "'"

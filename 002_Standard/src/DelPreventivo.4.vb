@@ -309,6 +309,10 @@ ERRHND:
             sqlUpdate = "DELETE FROM Preventivi WHERE ID=" & idsintetico & ""
             Dim cmd01x As New OleDbCommand(sqlUpdate, objConnection)
             adapter1 = cmd01x.ExecuteScalar
+            ' The document's client, header and VAT rates go with it.
+            For Each tabella As String In {"ClientePreventivo WHERE Fattura", "IntestazionePreventivi WHERE Fattura", "IvaPreventivi WHERE IDFattura"}
+                Principale.EseguiFatture(objConnection, "DELETE FROM " & tabella & "=@p0", idsintetico)
+            Next
 
 
             ' In Table01, CampoA5 is compared as quoted text, so the ID is written between quotes

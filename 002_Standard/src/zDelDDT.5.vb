@@ -301,6 +301,10 @@ errore:
             queries = "DELETE FROM DDT WHERE ID=" & id & ""
             command = New MySql.Data.MySqlClient.MySqlCommand(queries, objConnection)
             results = command.ExecuteScalar()
+            ' The document's client and header go with it.
+            For Each tabella As String In {"ClienteDDT WHERE Fattura", "IntestazioneDDT WHERE Fattura"}
+                Principale.EseguiFatture(objConnection, "DELETE FROM " & tabella & "=@p0", id)
+            Next
             queries = "SELECT count(CampoA2) FROM Table02 WHERE CampoA1='" & id & "'"
             command = New MySql.Data.MySqlClient.MySqlCommand(queries, objConnection)
             reader = command.ExecuteReader

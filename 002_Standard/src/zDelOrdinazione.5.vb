@@ -263,6 +263,10 @@ PROC_ERR:
             Dim myCommandOrdinazione As New MySqlCommand(MyStrSQL, objConnection)
             Dim myReaderOrdinazioni As MySqlDataAdapter
             myReaderOrdinazioni = myCommandOrdinazione.ExecuteScalar()
+            ' The order's client, header, VAT rates and ordered goods go with it.
+            For Each tabella As String In {"ClienteOrdinazione WHERE Fattura", "IntestazioneOrdinazione WHERE Fattura", "IvaOrdinazioni WHERE IDFattura", "MerceOrdinata WHERE IDOrdinazione"}
+                Principale.EseguiFatture(objConnection, "DELETE FROM " & tabella & "=@p0", Qtotali)
+            Next
 
             ' CampoA3 is compared as quoted text, not as a number.
             MyStrSQL = "SELECT count(CampoA4) FROM Table01 WHERE CampoA3='" & Qtotali & "'"

@@ -290,6 +290,10 @@ ChiudiWith:
             sql = "DELETE FROM Preventivi WHERE ID=" & IDpreventivo & ""
             comando = New MySql.Data.MySqlClient.MySqlCommand(sql, objConnection)
             adapter = comando.ExecuteScalar
+            ' The document's client, header and VAT rates go with it.
+            For Each tabella As String In {"ClientePreventivo WHERE Fattura", "IntestazionePreventivi WHERE Fattura", "IvaPreventivi WHERE IDFattura"}
+                Principale.EseguiFatture(objConnection, "DELETE FROM " & tabella & "=@p0", IDpreventivo)
+            Next
             ' Here the ID is compared as quoted text. The Table01 delete runs only when the count
             ' is above zero.
             sql = "SELECT count(CampoA6) FROM Table01 WHERE CampoA5='" & IDpreventivo & "'"
