@@ -21,7 +21,7 @@ Public Class FatturePA
         Dim visti As String() = Nothing
         Dim dialoghi As Timer = RispondiDialoghi(Nothing)
         Try
-            Dim fpa As Form = ComponiESalva(principale, "FatturePA")
+            Dim fpa As Form = ComponiESalva(principale, "FatturePA", AddressOf Sezioni)
             Clicca(fpa, "Button52") ' GENERA FILE <XML>, in the folder the dialog proposes
             visti = messaggi.ToArray()
         Finally
@@ -29,7 +29,7 @@ Public Class FatturePA
             Esci(principale)
         End Try
 
-        Assert.AreEqual({"Dati Inseriti.", "Dati Inseriti.", "Dati Inseriti.", "Salvare il documento N°:1, Anno:" & Date.Today.Year & "?", "File IT01234567890_00001.xml Generato."}, visti)
+        Assert.AreEqual({"Dati Inseriti.", "Dati Inseriti.", "Dati Inseriti.", "Dati Inseriti.", "Salvare il documento N°:1, Anno:" & Date.Today.Year & "?", "File IT01234567890_00001.xml Generato."}, visti)
         ' The document, its e-invoice (the composer issues it as invoice 2 of the year) and its file.
         Assert.AreEqual("1|" & Date.Today.Year, Sqlite("Database.mdb", "SELECT Numero,Anno FROM DocFtPA"))
         Assert.AreEqual("2|IT_01234567890_00001.xml|SI", Sqlite("Database.mdb", "SELECT Numero,NomeFile,Generata FROM FattureElettroniche"))
@@ -39,7 +39,8 @@ Public Class FatturePA
         Dim testo As String = documento.OuterXml
         For Each atteso As String In {"<CodiceDestinatario>UFABCD</CodiceDestinatario>", "<Denominazione>Ottica Aurora Srl</Denominazione>", "<Denominazione>Comune di Roma</Denominazione>",
                                       "<Descrizione>Montatura Aurora</Descrizione>", "<Descrizione>Lenti progressive</Descrizione>", "<PrezzoTotale>300.00</PrezzoTotale>",
-                                      "<ImponibileImporto>400.00</ImponibileImporto><Imposta>88.00</Imposta>"}
+                                      "<ImponibileImporto>416.00</ImponibileImporto><Imposta>91.52</Imposta>",
+                                      "<DatiCassaPrevidenziale><TipoCassa>TC22</TipoCassa><AlCassa>4.00</AlCassa><ImportoContributoCassa>16.00</ImportoContributoCassa><ImponibileCassa>400.00</ImponibileCassa><AliquotaIVA>22.00</AliquotaIVA></DatiCassaPrevidenziale>"}
             StringAssert.Contains(atteso, testo)
         Next
         Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
@@ -367,16 +368,32 @@ Public Class FatturePA
     End Sub
 
     ' The composer opened from its menu item behind the "Fatturazione Plus" check (the module
-    ' bought: Principale.TextBox7 = "SI"), the issued invoice composed and saved (SALVA DOCUMENTO).
-    Private Function ComponiESalva(ByVal principale As Form, ByVal nome As String) As Form
+    ' bought: Principale.TextBox7 = "SI"), the issued invoice composed (and the sections the test
+    ' adds) and saved (SALVA DOCUMENTO).
+    Private Function ComponiESalva(ByVal principale As Form, ByVal nome As String, Optional ByVal sezioni As Action(Of Form) = Nothing) As Form
         Casella(principale, "TextBox7").Text = "SI"
         Premi(principale, "VecchieFtPAV11ToolStripMenuItem")
         Dim fpa As Form = Modulo(nome)
         Attendi(Function() fpa.Visible)
         Componi(fpa)
+        If sezioni IsNot Nothing Then sezioni(fpa)
         Clicca(fpa, "Button51")
         Return fpa
     End Function
+
+    ' Beside the invoice's data, the optional sections the user ticks: the cassa previdenziale,
+    ' whose fields are off until its tick.
+    Private Sub Sezioni(ByVal fpa As Form)
+        Assert.IsFalse(CType(Casella(fpa, "Button14"), Button).Enabled, "cassa before its tick")
+        CType(Casella(fpa, "CheckBox10"), CheckBox).Checked = True
+        Dim cassa As ComboBox = Casella(fpa, "ComboBox16")
+        cassa.SelectedIndex = cassa.FindString("TC22")
+        Casella(fpa, "TextBox82").Text = "4.00"
+        Casella(fpa, "TextBox83").Text = "16.00"
+        Casella(fpa, "TextBox81").Text = "400.00"
+        Casella(fpa, "TextBox84").Text = "22.00"
+        Clicca(fpa, "Button14")
+    End Sub
 
     ' The issued invoice composed as an e-invoice, as a user copies it into FatturePA: document 1
     ' of this year with one invoice, the transmission and seller data, the customer picked from
