@@ -29,7 +29,7 @@ Public Class FatturePA
             Esci(principale)
         End Try
 
-        Assert.AreEqual({"Dati Inseriti.", "Dati Inseriti.", "Dati Inseriti.", "Dati Inseriti.", "Salvare il documento N°:1, Anno:" & Date.Today.Year & "?", "File IT01234567890_00001.xml Generato."}, visti)
+        Assert.AreEqual({"Dati Inseriti.", "Dati Inseriti.", "Dati Inseriti.", "Dati Inseriti.", "Dati Inseriti.", "Salvare il documento N°:1, Anno:" & Date.Today.Year & "?", "File IT01234567890_00001.xml Generato."}, visti)
         ' The document, its e-invoice (the composer issues it as invoice 2 of the year) and its file.
         Assert.AreEqual("1|" & Date.Today.Year, Sqlite("Database.mdb", "SELECT Numero,Anno FROM DocFtPA"))
         Assert.AreEqual("2|IT_01234567890_00001.xml|SI", Sqlite("Database.mdb", "SELECT Numero,NomeFile,Generata FROM FattureElettroniche"))
@@ -40,7 +40,8 @@ Public Class FatturePA
         For Each atteso As String In {"<CodiceDestinatario>UFABCD</CodiceDestinatario>", "<Denominazione>Ottica Aurora Srl</Denominazione>", "<Denominazione>Comune di Roma</Denominazione>",
                                       "<Descrizione>Montatura Aurora</Descrizione>", "<Descrizione>Lenti progressive</Descrizione>", "<PrezzoTotale>300.00</PrezzoTotale>",
                                       "<ImponibileImporto>416.00</ImponibileImporto><Imposta>91.52</Imposta>",
-                                      "<DatiCassaPrevidenziale><TipoCassa>TC22</TipoCassa><AlCassa>4.00</AlCassa><ImportoContributoCassa>16.00</ImportoContributoCassa><ImponibileCassa>400.00</ImponibileCassa><AliquotaIVA>22.00</AliquotaIVA></DatiCassaPrevidenziale>"}
+                                      "<DatiCassaPrevidenziale><TipoCassa>TC22</TipoCassa><AlCassa>4.00</AlCassa><ImportoContributoCassa>16.00</ImportoContributoCassa><ImponibileCassa>400.00</ImponibileCassa><AliquotaIVA>22.00</AliquotaIVA></DatiCassaPrevidenziale>",
+                                      "<AltriDatiGestionali><TipoDato>LOTTO</TipoDato><RiferimentoNumero>7.00</RiferimentoNumero></AltriDatiGestionali>"}
             StringAssert.Contains(atteso, testo)
         Next
         Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
@@ -382,7 +383,7 @@ Public Class FatturePA
     End Function
 
     ' Beside the invoice's data, the optional sections the user ticks: the cassa previdenziale,
-    ' whose fields are off until its tick.
+    ' whose fields are off until its tick, and a line's management data.
     Private Sub Sezioni(ByVal fpa As Form)
         Assert.IsFalse(CType(Casella(fpa, "Button14"), Button).Enabled, "cassa before its tick")
         CType(Casella(fpa, "CheckBox10"), CheckBox).Checked = True
@@ -393,6 +394,11 @@ Public Class FatturePA
         Casella(fpa, "TextBox81").Text = "400.00"
         Casella(fpa, "TextBox84").Text = "22.00"
         Clicca(fpa, "Button14")
+        ' A management datum of the first line, its number given as the user types it.
+        CType(Casella(fpa, "CheckBox23"), CheckBox).Checked = True
+        Casella(fpa, "ComboBox23").Text = "LOTTO"
+        Lascia(fpa, "TextBox169", "7")
+        Clicca(fpa, "Button11")
     End Sub
 
     ' The issued invoice composed as an e-invoice, as a user copies it into FatturePA: document 1
@@ -421,15 +427,14 @@ Public Class FatturePA
         Casella(fpa, "TextBox74").Text = Date.Today.ToString("yyyy-MM-dd")
         Clicca(fpa, "Button15")
         ' The two rows of the issued invoice, each with its VAT summary.
-        For Each riga As String() In {New String() {"Montatura Aurora", "1.00", "100.00", "100.00"}, New String() {"Lenti progressive", "2.00", "150.00", "300.00"}}
+        For Each riga As String() In {New String() {"Montatura Aurora", "1.00", "100"}, New String() {"Lenti progressive", "2.00", "150"}}
             Casella(fpa, "TextBox156").Text = riga(0)
             Casella(fpa, "TextBox157").Text = riga(1)
             Casella(fpa, "TextBox158").Text = "PZ"
-            Casella(fpa, "TextBox162").Text = riga(2)
-            Casella(fpa, "TextBox165").Text = riga(3)
+            ' The price, and with it the line's total and its summary's taxable amount.
+            Lascia(fpa, "TextBox162", riga(2))
             Casella(fpa, "TextBox166").Text = "22.00"
             Casella(fpa, "TextBox179").Text = "22.00"
-            Casella(fpa, "TextBox181").Text = riga(3)
             Casella(fpa, "ComboBox29").Text = "I"
             Clicca(fpa, "Button12")
         Next
@@ -516,6 +521,13 @@ Public Class FatturePA
         Loop
         Assert.IsTrue(pulsante.Visible AndAlso pulsante.Enabled, nome & " visible")
         pulsante.PerformClick()
+    End Sub
+
+    ' The box filled and left for the next one, as its user leaves it.
+    Private Sub Lascia(ByVal form As Form, ByVal nome As String, ByVal testo As String)
+        Dim box As Control = Casella(form, nome)
+        box.Text = testo
+        GetType(Control).GetMethod("OnLeave", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(box, New Object() {EventArgs.Empty})
     End Sub
 
     ' A row of the grid clicked, as its user clicks it.

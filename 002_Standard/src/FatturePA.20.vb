@@ -1,5 +1,6 @@
-' The optional sections of the composer, for FatturePA and zFatturePA alike: the two forms have
-' the same controls, and the handler of each form calls the Shared members here.
+' The optional sections and the amounts of the composer. The optional sections work in FatturePA
+' and zFatturePA alike: the two forms have the same controls, and the handler of each form calls
+' the Shared members here.
 Partial Public Class FatturePA
     Inherits System.Windows.Forms.Form
 
@@ -38,6 +39,15 @@ Partial Public Class FatturePA
                 Campo(Sezioni(Casella.Name)).Enabled = Casella.Checked
                 If Casella.Name = "CheckBox9" Then Campo("TextBox80").Text = If(Casella.Checked, "SI", "")
         End Select
+    End Sub
+
+    Private Sub Importo_Leave(sender As Object, e As EventArgs) Handles TextBox163.Leave, TextBox164.Leave, TextBox165.Leave, TextBox169.Leave, TextBox177.Leave, TextBox180.Leave
+        sender.Text = NumeroConDecimali(sender.Text)
+    End Sub
+
+    Private Sub TextBox165_TextChanged(sender As Object, e As EventArgs) Handles TextBox165.TextChanged
+        ' The line's total is the taxable amount of its summary, as its rate is the summary's rate.
+        TextBox181.Text = TextBox165.Text
     End Sub
 
 End Class
