@@ -41,13 +41,19 @@ Partial Public Class FatturePA
         End Select
     End Sub
 
-    Private Sub Importo_Leave(sender As Object, e As EventArgs) Handles TextBox163.Leave, TextBox164.Leave, TextBox165.Leave, TextBox169.Leave, TextBox177.Leave, TextBox180.Leave
-        sender.Text = NumeroConDecimali(sender.Text)
+    Private Sub Importo_Leave(sender As Object, e As EventArgs) Handles TextBox163.Leave, TextBox164.Leave, TextBox165.Leave, TextBox169.Leave, TextBox177.Leave, TextBox180.Leave, TextBox165.TextChanged
+        Importo(Me, sender)
     End Sub
 
-    Private Sub TextBox165_TextChanged(sender As Object, e As EventArgs) Handles TextBox165.TextChanged
-        ' The line's total is the taxable amount of its summary, as its rate is the summary's rate.
-        TextBox181.Text = TextBox165.Text
+    ''' <summary>
+    ''' An amount is formatted as its neighbours are, by the composer's NumeroConDecimali; the
+    ''' line's total, which its price works out, is its summary's taxable amount, as the line's
+    ''' rate is the summary's rate.
+    ''' </summary>
+    Public Shared Sub Importo(ByVal Modulo As Object, ByVal Casella As TextBox)
+        If Not Modulo.IsHandleCreated Then Exit Sub
+        Casella.Text = Modulo.NumeroConDecimali(Casella.Text)
+        If Casella.Name = "TextBox165" Then Modulo.Controls.Find("TextBox181", True)(0).Text = Casella.Text
     End Sub
 
 End Class

@@ -1,5 +1,5 @@
-' The handlers of zFatturePA's controls that work as FatturePA's do (FatturePA.20.vb); the
-' optional sections call the Shared members written there for both composers.
+' The handlers of zFatturePA's controls that work as FatturePA's do: they call the Shared members
+' that FatturePA.20.vb writes for both composers.
 Partial Public Class zFatturePA
     Inherits System.Windows.Forms.Form
 
@@ -7,13 +7,8 @@ Partial Public Class zFatturePA
         FatturePA.Sezione(Me, sender)
     End Sub
 
-    Private Sub Importo_Leave(sender As Object, e As EventArgs) Handles TextBox163.Leave, TextBox164.Leave, TextBox165.Leave, TextBox169.Leave, TextBox177.Leave, TextBox180.Leave
-        sender.Text = NumeroConDecimali(sender.Text)
-    End Sub
-
-    Private Sub TextBox165_TextChanged(sender As Object, e As EventArgs) Handles TextBox165.TextChanged
-        ' The line's total is the taxable amount of its summary, as its rate is the summary's rate.
-        TextBox181.Text = TextBox165.Text
+    Private Sub Importo_Leave(sender As Object, e As EventArgs) Handles TextBox163.Leave, TextBox164.Leave, TextBox165.Leave, TextBox169.Leave, TextBox177.Leave, TextBox180.Leave, TextBox165.TextChanged
+        FatturePA.Importo(Me, sender)
     End Sub
 
 End Class
