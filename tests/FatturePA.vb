@@ -29,7 +29,7 @@ Public Class FatturePA
             Esci(principale)
         End Try
 
-        Assert.AreEqual({"Dati Inseriti.", "Dati Inseriti.", "Dati Inseriti.", "Dati Inseriti.", "Dati Inseriti.", "Salvare il documento N°:1, Anno:" & Date.Today.Year & "?", "File IT01234567890_00001.xml Generato."}, visti)
+        Assert.AreEqual({"Dati Inseriti.", "Dati Inseriti.", "Dati Inseriti.", "Dati Inseriti.", "Dati Inseriti.", "Dati Inseriti.", "Salvare il documento N°:1, Anno:" & Date.Today.Year & "?", "File IT01234567890_00001.xml Generato."}, visti)
         ' The document, its e-invoice (the composer issues it as invoice 2 of the year) and its file.
         Assert.AreEqual("1|" & Date.Today.Year, Sqlite("Database.mdb", "SELECT Numero,Anno FROM DocFtPA"))
         Assert.AreEqual("2|IT_01234567890_00001.xml|SI", Sqlite("Database.mdb", "SELECT Numero,NomeFile,Generata FROM FattureElettroniche"))
@@ -41,7 +41,8 @@ Public Class FatturePA
                                       "<Descrizione>Montatura Aurora</Descrizione>", "<Descrizione>Lenti progressive</Descrizione>", "<PrezzoTotale>300.00</PrezzoTotale>",
                                       "<ImponibileImporto>416.00</ImponibileImporto><Imposta>91.52</Imposta>",
                                       "<DatiCassaPrevidenziale><TipoCassa>TC22</TipoCassa><AlCassa>4.00</AlCassa><ImportoContributoCassa>16.00</ImportoContributoCassa><ImponibileCassa>400.00</ImponibileCassa><AliquotaIVA>22.00</AliquotaIVA></DatiCassaPrevidenziale>",
-                                      "<AltriDatiGestionali><TipoDato>LOTTO</TipoDato><RiferimentoNumero>7.00</RiferimentoNumero></AltriDatiGestionali>"}
+                                      "<AltriDatiGestionali><TipoDato>LOTTO</TipoDato><RiferimentoNumero>7.00</RiferimentoNumero></AltriDatiGestionali>",
+                                      "<DatiPagamento><CondizioniPagamento>TP02</CondizioniPagamento><DettaglioPagamento><ModalitaPagamento>MP05</ModalitaPagamento><ImportoPagamento>507.52</ImportoPagamento>"}
             StringAssert.Contains(atteso, testo)
         Next
         Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
@@ -383,7 +384,7 @@ Public Class FatturePA
     End Function
 
     ' Beside the invoice's data, the optional sections the user ticks: the cassa previdenziale,
-    ' whose fields are off until its tick, and a line's management data.
+    ' whose fields are off until its tick, a line's management data and the payment.
     Private Sub Sezioni(ByVal fpa As Form)
         Assert.IsFalse(CType(Casella(fpa, "Button14"), Button).Enabled, "cassa before its tick")
         CType(Casella(fpa, "CheckBox10"), CheckBox).Checked = True
@@ -399,6 +400,15 @@ Public Class FatturePA
         Casella(fpa, "ComboBox23").Text = "LOTTO"
         Lascia(fpa, "TextBox169", "7")
         Clicca(fpa, "Button11")
+        ' The payment, completo by bank transfer: the method picked gives its code.
+        CType(Casella(fpa, "CheckBox27"), CheckBox).Checked = True
+        Dim condizioni As ComboBox = Casella(fpa, "ComboBox30")
+        condizioni.SelectedIndex = condizioni.FindString("TP02")
+        Assert.AreEqual("Pagamento completo", Casella(fpa, "TextBox93").Text)
+        Dim modalita As ComboBox = Casella(fpa, "ComboBox31")
+        modalita.SelectedIndex = modalita.FindString("MP05")
+        Casella(fpa, "TextBox190").Text = "507.52"
+        Clicca(fpa, "Button21")
     End Sub
 
     ' The issued invoice composed as an e-invoice, as a user copies it into FatturePA: document 1

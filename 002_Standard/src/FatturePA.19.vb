@@ -643,20 +643,26 @@ Partial Public Class FatturePA
 
     ''' <summary>
     ''' The customer picked from the list (CLIENTE holds the Anagrafica ID of each entry) fills the
-    ''' Cessionario Committente: a company name makes it a Persona Giuridica.
+    ''' Cessionario Committente: a company name makes it a Persona Giuridica. Picked from the same
+    ''' list as the transmitter (ComboBox67), its tax code, else its VAT number, is the transmitter's.
     ''' </summary>
-    Private Sub ComboBox68_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboBox68.SelectedIndexChanged
-        If ComboBox68.SelectedIndex < 0 Then Exit Sub
+    Private Sub ComboBox68_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboBox68.SelectedIndexChanged, ComboBox67.SelectedIndexChanged
+        Dim Scelta As ComboBox = sender
+        If Scelta.SelectedIndex < 0 Then Exit Sub
         If objConnection.State = ConnectionState.Closed Then objConnection.Open()
         Dim cmd As New OleDbCommand("SELECT RagioneSociale,Cognome,Nome,CodiceFiscale,Piva,ResVia,ResN,ResCap,ResCitta,ResProvincia FROM Anagrafica WHERE ID=?", objConnection)
-        cmd.Parameters.AddWithValue("?", CLIENTE(ComboBox68.SelectedIndex))
+        cmd.Parameters.AddWithValue("?", CLIENTE(Scelta.SelectedIndex))
         Dim rd As OleDbDataReader = cmd.ExecuteReader()
         rd.Read()
-        TextBox54.Text = rd(0).ToString : TextBox52.Text = rd(1).ToString : TextBox53.Text = rd(2).ToString
-        TextBox55.Text = rd(3).ToString : TextBox56.Text = rd(4).ToString
-        TextBox63.Text = rd(5).ToString : TextBox62.Text = rd(6).ToString : TextBox61.Text = rd(7).ToString
-        TextBox60.Text = rd(8).ToString : TextBox59.Text = rd(9).ToString
-        If TextBox54.Text <> "" Then RadioButton5.Checked = True Else RadioButton6.Checked = True
+        If Scelta Is ComboBox67 Then
+            TextBox3.Text = If(rd(3).ToString <> "", rd(3).ToString, rd(4).ToString)
+        Else
+            TextBox54.Text = rd(0).ToString : TextBox52.Text = rd(1).ToString : TextBox53.Text = rd(2).ToString
+            TextBox55.Text = rd(3).ToString : TextBox56.Text = rd(4).ToString
+            TextBox63.Text = rd(5).ToString : TextBox62.Text = rd(6).ToString : TextBox61.Text = rd(7).ToString
+            TextBox60.Text = rd(8).ToString : TextBox59.Text = rd(9).ToString
+            If TextBox54.Text <> "" Then RadioButton5.Checked = True Else RadioButton6.Checked = True
+        End If
         rd.Close()
         If objConnection.State = ConnectionState.Open Then objConnection.Close()
     End Sub

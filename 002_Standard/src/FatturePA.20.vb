@@ -1,6 +1,6 @@
-' The optional sections and the amounts of the composer. The optional sections work in FatturePA
-' and zFatturePA alike: the two forms have the same controls, and the handler of each form calls
-' the Shared members here.
+' The optional sections, the amounts and the code lists of the composer, in FatturePA and
+' zFatturePA alike: the two forms have the same controls, and the handler of each form calls the
+' Shared members here.
 Partial Public Class FatturePA
     Inherits System.Windows.Forms.Form
 
@@ -25,19 +25,18 @@ Partial Public Class FatturePA
     Public Shared Sub Sezione(ByVal Modulo As Form, ByVal Casella As Object)
         ' While the designer builds the form its ticks and fields already agree.
         If Not Modulo.IsHandleCreated Then Exit Sub
-        Dim Campo As Func(Of String, Object) = Function(Nome) Modulo.Controls.Find(Nome, True)(0)
         Select Case Casella.Name
             Case "RadioButton1", "RadioButton2"
-                Campo("TextBox13").Enabled = Campo("RadioButton1").Checked
-                Campo("TextBox14").Enabled = Not Campo("RadioButton1").Checked
-                Campo("TextBox15").Enabled = Not Campo("RadioButton1").Checked
+                Campo(Modulo, "TextBox13").Enabled = Campo(Modulo, "RadioButton1").Checked
+                Campo(Modulo, "TextBox14").Enabled = Not Campo(Modulo, "RadioButton1").Checked
+                Campo(Modulo, "TextBox15").Enabled = Not Campo(Modulo, "RadioButton1").Checked
             Case "CheckBox6", "CheckBox7", "CheckBox8"
-                Campo("TextBox36").Enabled = Campo("CheckBox6").Checked Or Campo("CheckBox7").Checked Or Campo("CheckBox8").Checked
+                Campo(Modulo, "TextBox36").Enabled = Campo(Modulo, "CheckBox6").Checked Or Campo(Modulo, "CheckBox7").Checked Or Campo(Modulo, "CheckBox8").Checked
             Case "CheckBox12"
-                Campo("TextBox92").Text = If(Casella.Checked, "SI", "")
+                Campo(Modulo, "TextBox92").Text = If(Casella.Checked, "SI", "")
             Case Else
-                Campo(Sezioni(Casella.Name)).Enabled = Casella.Checked
-                If Casella.Name = "CheckBox9" Then Campo("TextBox80").Text = If(Casella.Checked, "SI", "")
+                Campo(Modulo, Sezioni(Casella.Name)).Enabled = Casella.Checked
+                If Casella.Name = "CheckBox9" Then Campo(Modulo, "TextBox80").Text = If(Casella.Checked, "SI", "")
         End Select
     End Sub
 
@@ -53,7 +52,40 @@ Partial Public Class FatturePA
     Public Shared Sub Importo(ByVal Modulo As Object, ByVal Casella As TextBox)
         If Not Modulo.IsHandleCreated Then Exit Sub
         Casella.Text = Modulo.NumeroConDecimali(Casella.Text)
-        If Casella.Name = "TextBox165" Then Modulo.Controls.Find("TextBox181", True)(0).Text = Casella.Text
+        If Casella.Name = "TextBox165" Then Campo(Modulo, "TextBox181").Text = Casella.Text
+    End Sub
+
+    Private Shared Function Campo(ByVal Modulo As Control, ByVal Nome As String) As Object
+        Return Modulo.Controls.Find(Nome, True)(0)
+    End Function
+
+    Private Sub Codice_KeyPress(sender As Object, e As KeyPressEventArgs) Handles ComboBox12.KeyPress, ComboBox26.KeyPress, ComboBox27.KeyPress, ComboBox28.KeyPress, ComboBox29.KeyPress, ComboBox30.KeyPress
+        Codice(Me, sender, e)
+    End Sub
+
+    ''' <summary>
+    ''' The currency is typed in capitals, as the countries are; the lines, the VAT chargeability
+    ''' and the payment terms take only their list's entries, the codes the XML is written with.
+    ''' </summary>
+    Public Shared Sub Codice(ByVal Modulo As Object, ByVal Casella As ComboBox, ByVal e As KeyPressEventArgs)
+        If Casella.Name = "ComboBox12" Then e.KeyChar = Convert.ToChar(Modulo.Maius(Asc(e.KeyChar))) Else e.Handled = True
+    End Sub
+
+    Private Sub Scelta_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboBox30.SelectedIndexChanged, ComboBox31.SelectedIndexChanged, ComboBox66.SelectedIndexChanged
+        If sender Is ComboBox66 Then numerofattura() Else Pagamento(Me, sender)
+    End Sub
+
+    ''' <summary>
+    ''' The payment terms picked show their meaning beside them (in FatturePAFast's words); the
+    ''' method picked ("MP05 bonifico") gives its code to the hidden box the payment row keeps.
+    ''' (A numbering picked gives the next invoice number of its series: numerofattura.)
+    ''' </summary>
+    Public Shared Sub Pagamento(ByVal Modulo As Control, ByVal Casella As ComboBox)
+        If Casella.Name = "ComboBox30" Then
+            Campo(Modulo, "TextBox93").Text = If(Casella.SelectedIndex < 0, "", {"Pagamento a rate", "Pagamento completo", "Anticipo"}(Casella.SelectedIndex))
+        Else
+            Campo(Modulo, "TextBox125").Text = Strings.Left(Casella.Text, 4)
+        End If
     End Sub
 
 End Class

@@ -11,4 +11,12 @@ Partial Public Class zFatturePA
         FatturePA.Importo(Me, sender)
     End Sub
 
+    Private Sub Codice_KeyPress(sender As Object, e As KeyPressEventArgs) Handles ComboBox12.KeyPress, ComboBox26.KeyPress, ComboBox27.KeyPress, ComboBox28.KeyPress, ComboBox29.KeyPress, ComboBox30.KeyPress
+        FatturePA.Codice(Me, sender, e)
+    End Sub
+
+    Private Sub Scelta_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboBox30.SelectedIndexChanged, ComboBox31.SelectedIndexChanged, ComboBox66.SelectedIndexChanged
+        If sender Is ComboBox66 Then numerofattura() Else FatturePA.Pagamento(Me, sender)
+    End Sub
+
 End Class
