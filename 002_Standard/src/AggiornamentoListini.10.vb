@@ -436,6 +436,66 @@ Partial Public Class AggiornamentoListini
 #End Region
 
 
-    Private Sub ImportaFileMarchon2()
-    End Sub
+#Region "Marchon"
+
+  Private Sub ImportaFileMarchon2()
+    MsgBox("Aggiornamento Avviato! (l'operazione potrebbe richiedere qualche minuto)" & vbCrLf & "Attendere il messaggio di Fine Aggiornamento.", MsgBoxStyle.Information)
+    Marchon(TextBox52.Text)
+    Sostituisci("Marchon")
+    AggiornaData("Marchon")
+    MsgBox("Listini Marchon Aggiornati!", MsgBoxStyle.Information)
+  End Sub
+
+  ''' <summary>
+  ''' The Marchon list comes as an Access file (the Marchon.mdb that Button98 downloads) holding a
+  ''' Marchon table laid out as every supplier table is, so its columns are read by position 1 to
+  ''' 11, as Sostituisci reads them.
+  ''' </summary>
+  Private Sub Marchon(ByVal PercorsoFile As String)
+    If objConnectionLOC.State = ConnectionState.Closed Then
+      objConnectionLOC.Open()
+    End If
+    Dim objCmdDel As New OleDbCommand("DELETE * FROM Marchon", objConnectionLOC)
+    Dim objAdapt As OleDbDataAdapter = objCmdDel.ExecuteScalar()
+    Dim objConn As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & PercorsoFile & ";Persist Security Info=False")
+    objConn.Open()
+    Dim rs As OleDbDataReader = New OleDbCommand("SELECT * FROM Marchon", objConn).ExecuteReader
+    While rs.Read()
+      Dim StrSql As String = "INSERT INTO Marchon (CODBAR,Linea,Modello,Calibro,Ponte,Asta,Colore,Tipologia,CODEST,PrezzoA,PrezzoV,Fornitore) VALUES (?,?,?,?,?,?,?,?,?,?,?,'Marchon')"
+      Dim myOleDbCommand As New OleDbCommand(StrSql, objConnectionLOC)
+      For c As Integer = 1 To 11
+        myOleDbCommand.Parameters.AddWithValue("?", rs(c))
+      Next
+      Dim objAdaptP1 As OleDbDataAdapter = myOleDbCommand.ExecuteScalar()
+    End While
+    rs.Close()
+    objConn.Close()
+    If objConnectionLOC.State = ConnectionState.Open Then
+      objConnectionLOC.Close()
+    End If
+  End Sub
+
+#End Region
+
+#Region "Vespa e Trevi Coliseum"
+
+  Private Sub BackgroundWorker23_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker23.DoWork
+    Me.WebBrowser23.Navigate("http://www.vespa.com/")
+    CaricaDatiVespa()
+  End Sub
+
+  Private Sub BackgroundWorker24_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker24.DoWork
+    Me.WebBrowser24.Navigate("http://www.trevicoliseum.it/")
+    CaricaDatiTreviColiseum()
+  End Sub
+
+  Private Sub Button112_Click(sender As System.Object, e As System.EventArgs) Handles Button112.Click
+    DeleteListini("Vespa")
+  End Sub
+
+  Private Sub Button116_Click(sender As System.Object, e As System.EventArgs) Handles Button116.Click
+    DeleteListini("Trevi-Coliseum")
+  End Sub
+
+#End Region
 End Class

@@ -532,6 +532,33 @@ Partial Public Class AggiornamentoListini
     End Sub
 
 
+    ''' <summary>
+    ''' Same lookup as CaricaDatiDiesse, for the 'Polar' row, shown in Label28.
+    ''' </summary>
     Private Sub CaricaDatiPolar()
+        Dim Data As String
+        Dim objDataReader As System.Data.OleDb.OleDbDataReader
+        If objConnection.State = ConnectionState.Closed Then
+            objConnection.Open()
+        End If
+        Try
+            Dim Query As Object = "SELECT * FROM DateListini WHERE Listino='Polar'"
+            Dim objCommand As New System.Data.OleDb.OleDbCommand(Query, objConnection)
+            objDataReader = objCommand.ExecuteReader
+            objDataReader.Read()
+            Data = objDataReader.Item(2)
+            objDataReader.Close()
+            If Data = "00000000" Then
+                Label28.Text = "(Mai)"
+            Else
+                Label28.Text = "(" & Data.Substring(0, 4) & "/" & Data.Substring(4, 2) & "/" & Data.Substring(6, 2) & ")"
+            End If
+
+        Catch ex As Exception
+            Label28.Text = "(Mai)"
+        End Try
+        If objConnection.State = ConnectionState.Open Then
+            objConnection.Close()
+        End If
     End Sub
 End Class

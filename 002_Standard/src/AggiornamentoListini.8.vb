@@ -379,12 +379,13 @@ Partial Public Class AggiornamentoListini
     End Sub
 
     ''' <summary>
-    ''' This reads the DateListini row for 'Marcolin' and shows its Data value in Label5.
+    ''' This reads the DateListini row for 'Marchon', which AggiornaData writes, and shows its Data
+    ''' value in Label5.
     ''' </summary>
     Private Sub CaricaDatiMarchon()
         If objConnection.State = ConnectionState.Closed Then objConnection.Open()
         Try
-            Dim SQL = "SELECT * FROM DateListini WHERE Listino='Marcolin'"
+            Dim SQL = "SELECT * FROM DateListini WHERE Listino='Marchon'"
             Dim objCmd As New OleDbCommand(SQL, objConnection)
             Dim objRead As OleDbDataReader = objCmd.ExecuteReader()
             objRead.Read()

@@ -628,4 +628,113 @@ Partial Public Class AggiornamentoListini
     Private Sub Button95_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button95.Click
         DeleteListini("Oakley")
     End Sub
+
+    ''' <summary>
+    ''' The supplier's site is loaded by its worker the first time its page is entered, as on the
+    ''' pages of Safilo, Marcolin and Marchon.
+    ''' </summary>
+    Private Sub ApriSito(ByVal browser As WebBrowser, ByVal lavoro As System.ComponentModel.BackgroundWorker)
+        browser.ScriptErrorsSuppressed = True
+        If browser.ReadyState = WebBrowserReadyState.Uninitialized AndAlso Not lavoro.IsBusy Then lavoro.RunWorkerAsync()
+    End Sub
+
+    Private Sub TabPage5_Enter(ByVal sender As Object, ByVal e As EventArgs) Handles TabPage5.Enter
+        ApriSito(WebBrowser5, BackgroundWorker5)
+    End Sub
+
+    Private Sub TabPage6_Enter(ByVal sender As Object, ByVal e As EventArgs) Handles TabPage6.Enter
+        ApriSito(WebBrowser6, BackgroundWorker6)
+    End Sub
+
+    Private Sub TabPage7_Enter(ByVal sender As Object, ByVal e As EventArgs) Handles TabPage7.Enter
+        ApriSito(WebBrowser7, BackgroundWorker7)
+    End Sub
+
+    Private Sub TabPage8_Enter(ByVal sender As Object, ByVal e As EventArgs) Handles TabPage8.Enter
+        ApriSito(WebBrowser8, BackgroundWorker8)
+    End Sub
+
+    Private Sub TabPage9_Enter(ByVal sender As Object, ByVal e As EventArgs) Handles TabPage9.Enter
+        ApriSito(WebBrowser9, BackgroundWorker9)
+    End Sub
+
+    Private Sub TabPage10_Enter(ByVal sender As Object, ByVal e As EventArgs) Handles TabPage10.Enter
+        ApriSito(WebBrowser10, BackgroundWorker10)
+    End Sub
+
+    Private Sub TabPage11_Enter(ByVal sender As Object, ByVal e As EventArgs) Handles TabPage11.Enter
+        ApriSito(WebBrowser11, BackgroundWorker11)
+    End Sub
+
+    Private Sub TabPage12_Enter(ByVal sender As Object, ByVal e As EventArgs) Handles TabPage12.Enter
+        ApriSito(WebBrowser12, BackgroundWorker12)
+    End Sub
+
+    Private Sub TabPage13_Enter(ByVal sender As Object, ByVal e As EventArgs) Handles TabPage13.Enter
+        ApriSito(WebBrowser13, BackgroundWorker13)
+    End Sub
+
+    Private Sub TabPage14_Enter(ByVal sender As Object, ByVal e As EventArgs) Handles TabPage14.Enter
+        ApriSito(WebBrowser14, BackgroundWorker14)
+    End Sub
+
+    Private Sub TabPage15_Enter(ByVal sender As Object, ByVal e As EventArgs) Handles TabPage15.Enter
+        ApriSito(WebBrowser15, BackgroundWorker15)
+    End Sub
+
+    Private Sub TabPage16_Enter(ByVal sender As Object, ByVal e As EventArgs) Handles TabPage16.Enter
+        ApriSito(WebBrowser16, BackgroundWorker16)
+    End Sub
+
+    Private Sub TabPage17_Enter(ByVal sender As Object, ByVal e As EventArgs) Handles TabPage17.Enter
+        ApriSito(WebBrowser17, BackgroundWorker17)
+    End Sub
+
+    Private Sub TabPage18_Enter(ByVal sender As Object, ByVal e As EventArgs) Handles TabPage18.Enter
+        ApriSito(WebBrowser18, BackgroundWorker18)
+    End Sub
+
+    Private Sub TabPage24_Enter(ByVal sender As Object, ByVal e As EventArgs) Handles TabPage24.Enter
+        ApriSito(WebBrowser23, BackgroundWorker23)
+    End Sub
+
+    Private Sub TabPage25_Enter(ByVal sender As Object, ByVal e As EventArgs) Handles TabPage25.Enter
+        ApriSito(WebBrowser24, BackgroundWorker24)
+    End Sub
+
+    ''' <summary>
+    ''' Opens in the system's browser the page shown on the button's own page, as Button76 does on
+    ''' Oakley's.
+    ''' </summary>
+    Private Sub ApriPagina_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button22.Click, Button40.Click, Button41.Click, Button42.Click, Button43.Click, Button44.Click, Button45.Click, Button46.Click, Button47.Click, Button48.Click, Button49.Click, Button50.Click, Button51.Click, Button68.Click, Button115.Click, Button119.Click
+        System.Diagnostics.Process.Start(CType(sender, Control).Parent.Controls.OfType(Of WebBrowser)().First().Url.ToString())
+    End Sub
+
+    ' Diesse ______________________________________
+
+    Private Sub Button71_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button71.Click
+        OpenFileDialog1.Filter = "CSV (*.csv)|*.csv| All files (*.*)|*.*"
+        If OpenFileDialog1.ShowDialog = System.Windows.Forms.DialogResult.OK Then
+            TextBox49.Text = OpenFileDialog1.FileName
+        Else
+            TextBox49.Text = ""
+            MsgBox("Nessun File Selezionato", MsgBoxStyle.Exclamation)
+        End If
+    End Sub
+
+    Private Sub Button72_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button72.Click
+        If TextBox49.Text <> "" And File.Exists(TextBox49.Text) Then
+            ImportaFileDiesse()
+        Else
+            MsgBox("Impossibile proseguire! Nessun File Selezionato!", MsgBoxStyle.Exclamation)
+        End If
+    End Sub
+
+    Private Sub ImportaFileDiesse()
+        MsgBox("Aggiornamento Avviato! (l'operazione potrebbe richiedere qualche minuto)" & vbNewLine & "Attendere il messaggio di Fine Aggiornamento.", MsgBoxStyle.Information)
+        Diesse(TextBox49.Text)
+        Sostituisci("Diesse")
+        AggiornaData("Diesse")
+        MsgBox("Listini Diesse Aggiornati!", MsgBoxStyle.Information)
+    End Sub
 End Class

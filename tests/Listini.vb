@@ -1,0 +1,109 @@
+Imports System.IO
+Imports NUnit.Framework
+
+' The suppliers' price lists: Merce > Aggiornamento Listini, behind its password, imports the files
+' the suppliers ship into their tables of Upgrade.mdb and into Listini, and dates them in
+' DateListini; Merce > Sfoglia Listini shows Listini.
+<TestFixture>
+Public Class Listini
+
+    ' The password asked wrong is refused; the right one opens the form and is kept. On Kering's
+    ' page its .xlsx, on Diesse's its ;-separated .csv, each chosen with Scegli File... and read with
+    ' Importa Listino, as the suppliers lay them out (the columns the import reads).
+    <Test>
+    Public Sub AggiornamentoListiniImportaKeringEDiesseDopoLaPassword()
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Dim cartella As String = NuovaCartella()
+        Dim kering As String = Path.Combine(cartella, "Kering.xlsx")
+        Dim cartellaXlsx As New NPOI.XSSF.UserModel.XSSFWorkbook()
+        Dim foglio As NPOI.SS.UserModel.ISheet = cartellaXlsx.CreateSheet("Listino")
+        Riga(foglio, 0, "EAN", "Codice", "Marchio", "Modello", "Colore", "Calibro", "Ponte", "Asta", "Tipologia", "Prezzo USD", "Materiale", "Genere", "Forma", "Prezzo Acquisto", "Prezzo Pubblico")
+        Riga(foglio, 1, "'889652123456", "GG0010O-001", "Gucci", "GG0010O", "Nero", "53", "18", "145", "OCCHIALE DA VISTA", "150", "Acetato", "Donna", "Cat", 120.5, 250)
+        Riga(foglio, 2, "889652654321", "GG0020S-002", "Gucci", "GG0020S", "Avana", "55", "17", "140", "OCCHIALE DA SOLE", "180", "Metallo", "Uomo", "Pilot", 140, 290)
+        Using flusso As New FileStream(kering, FileMode.Create)
+            cartellaXlsx.Write(flusso)
+        End Using
+        Dim diesse As String = Path.Combine(cartella, "Diesse.csv")
+        File.WriteAllLines(diesse, {
+            "CODBAR;CODEST;LINEA;MODELLO;COLORE;CALIBRO;PONTE;ASTA;PRINTCOD;DESCRIZIONE;VERSIONE;TIPOLOGIA;PREZZO ACQUISTO;PREZZO LISTINO",
+            "8033000111222;DS100-C1;Diesse;DS100;Blu;50;19;140;P100;Ovale;C1;VISTA;45,50;99,00"})
+        Try
+            ' A wrong password: refused, and the form is not opened.
+            Dim risposte As Timer = Rispondi("SBAGLIATA")
+            Premi(principale, "AggiornamentoListiniToolStripMenuItem")
+            risposte.Stop()
+            Assert.AreEqual("La Password inserita NON è corretta!", messaggi.Last())
+            Assert.IsFalse(principale.MdiChildren.Any(Function(f) f.Name = "AggiornamentoListini"))
+            risposte = Rispondi("TORVALIO33")
+            Premi(principale, "AggiornamentoListiniToolStripMenuItem")
+            Dim form As Form = Modulo("AggiornamentoListini")
+            Attendi(Function() form.Visible)
+            StringAssert.StartsWith("La Password inserita è corretta!", messaggi.Last())
+            Assert.AreEqual("TORVALIO33", Sqlite("Database.mdb", "SELECT PassList FROM PermessoListini WHERE ID=1"))
+
+            Importa(form, "TabPage23", "BackgroundWorker22", kering, "Button109", "TextBox59", "Button110")
+            Assert.AreEqual("Listini Kering Aggiornati!", messaggi.Last())
+            Importa(form, "TabPage17", "BackgroundWorker17", diesse, "Button71", "TextBox49", "Button72")
+            risposte.Stop()
+            Assert.AreEqual("Listini Diesse Aggiornati!", messaggi.Last())
+        Finally
+            Esci(principale)
+        End Try
+
+        ' Only the rows with a numeric barcode, the sunglasses told apart from the spectacles.
+        Assert.AreEqual("889652123456|Gucci|GG0010O|53 - 18|18|VISTA|GG0010O-001|120.5|250.0" & vbLf & "889652654321|Gucci|GG0020S|55 - 17|17|SOLE|GG0020S-002|140.0|290.0",
+                        Sqlite("Upgrade.mdb", "SELECT CODBAR,Linea,Modello,Calibro,Ponte,Tipologia,CODEST,PrezzoA,PrezzoV FROM Kering ORDER BY CODBAR"))
+        Assert.AreEqual("8033000111222|Diesse|DS100 - C1 (Ovale)|Blu|50|19|140|VISTA|DS100-C1|45.5|99.0",
+                        Sqlite("Upgrade.mdb", "SELECT CODBAR,Linea,Modello,Colore,Calibro,Ponte,Asta,Tipologia,CODEST,PrezzoA,PrezzoV FROM Diesse"))
+        Assert.AreEqual("Diesse|8033000111222|45.5" & vbLf & "Kering|889652123456|120.5" & vbLf & "Kering|889652654321|140.0",
+                        Sqlite("Upgrade.mdb", "SELECT Fornitore,CODBAR,PrezzoA FROM Listini ORDER BY Fornitore,CODBAR"))
+        Assert.AreEqual("Diesse|" & Date.Today.ToString("yyyyMMdd") & vbLf & "Kering|" & Date.Today.ToString("yyyyMMdd"),
+                        Sqlite("Database.mdb", "SELECT Listino,Data FROM DateListini ORDER BY Listino"))
+    End Sub
+
+    ' A page's site is loaded by its worker when the page is entered: the worker is let finish, the
+    ' file chosen in the dialog (answered with the path given) and imported.
+    Private Shared Sub Importa(ByVal form As Form, ByVal pagina As String, ByVal lavoro As String, ByVal percorso As String, ByVal scegli As String, ByVal percorsoScelto As String, ByVal importa As String)
+        CType(Casella(form, "TabControl1"), TabControl).SelectedTab = Casella(form, pagina)
+        AttendiLavoro(Casella(form, lavoro), 200)
+        CType(Casella(form, "OpenFileDialog1"), OpenFileDialog).FileName = percorso
+        CType(Casella(form, scegli), Button).PerformClick()
+        Assert.AreEqual(percorso, Casella(form, percorsoScelto).Text)
+        CType(Casella(form, importa), Button).PerformClick()
+    End Sub
+
+    ' A fresh folder for the suppliers' files.
+    Private Shared Function NuovaCartella() As String
+        NuovaCartella = Path.Combine(Application.StartupPath, "Listini")
+        If Directory.Exists(NuovaCartella) Then Directory.Delete(NuovaCartella, True)
+        Directory.CreateDirectory(NuovaCartella)
+    End Function
+
+    Private Shared Sub Riga(ByVal foglio As NPOI.SS.UserModel.ISheet, ByVal numero As Integer, ByVal ParamArray valori As Object())
+        Dim riga As NPOI.SS.UserModel.IRow = foglio.CreateRow(numero)
+        For i As Integer = 0 To valori.Length - 1
+            If TypeOf valori(i) Is String Then riga.CreateCell(i).SetCellValue(CStr(valori(i))) Else riga.CreateCell(i).SetCellValue(CDbl(valori(i)))
+        Next
+    End Sub
+
+    ' A timer that answers the input box (a plain form with a box and OK) with valore, and the file
+    ' dialogs with their Open button, on the file name the test gave them.
+    Private Shared Function Rispondi(ByVal valore As String) As Timer
+        Dim timer As New Timer With {.Interval = 100}
+        AddHandler timer.Tick, Sub()
+                                   For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                                       If Not f.Visible Then Continue For
+                                       If f.GetType() Is GetType(Form) AndAlso f.Controls.OfType(Of TextBox).Any() Then
+                                           f.Controls.OfType(Of TextBox).First().Text = valore
+                                           f.DialogResult = DialogResult.OK
+                                       ElseIf f.GetType().FullName.EndsWith("DialogForm") Then
+                                           CType(f.AcceptButton, Button).PerformClick()
+                                       End If
+                                   Next
+                               End Sub
+        timer.Start()
+        Return timer
+    End Function
+
+End Class
