@@ -62,6 +62,60 @@ Public Class Listini
                         Sqlite("Database.mdb", "SELECT Listino,Data FROM DateListini ORDER BY Listino"))
     End Sub
 
+    ' Marchon's list comes as an Access file holding a Marchon table; once imported, the page shows
+    ' its date when the form is opened again, and Elimina Listino Caricato takes it away.
+    <Test>
+    Public Sub AggiornamentoListiniMarchonDaAccessPoiEliminato()
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Dim marchon As String = Path.Combine(NuovaCartella(), "Marchon.mdb")
+        Sqlite(marchon, "CREATE TABLE Marchon (ID INTEGER PRIMARY KEY AUTOINCREMENT, CODBAR TEXT, Linea TEXT, Modello TEXT, Calibro TEXT, Ponte TEXT, Asta TEXT, Colore TEXT, Tipologia TEXT, CODEST TEXT, PrezzoA DOUBLE, PrezzoV DOUBLE, Fornitore TEXT);" &
+               "INSERT INTO Marchon (CODBAR,Linea,Modello,Calibro,Ponte,Asta,Colore,Tipologia,CODEST,PrezzoA,PrezzoV,Fornitore) VALUES ('883121987654','Calvin Klein','CK5390','52','17','140','Nero','VISTA','CK5390-001',55.5,119,'Marchon')")
+        Sqlite("Database.mdb", "UPDATE PermessoListini SET PassList='TORVALIO33' WHERE ID=1")
+        Dim risposte As Timer = Rispondi("")
+        Try
+            Premi(principale, "AggiornamentoListiniToolStripMenuItem")
+            Dim form As Form = Modulo("AggiornamentoListini")
+            Importa(form, "TabPage4", "BackgroundWorker4", marchon, "Button96", "TextBox52", "Button97")
+            Assert.AreEqual("Listini Marchon Aggiornati!", messaggi.Last())
+            Assert.AreEqual("Marchon|883121987654|CK5390|55.5|119.0", Sqlite("Upgrade.mdb", "SELECT Fornitore,CODBAR,Modello,PrezzoA,PrezzoV FROM Listini"))
+            form.Close()
+
+            Premi(principale, "AggiornamentoListiniToolStripMenuItem")
+            form = Modulo("AggiornamentoListini")
+            Attendi(Function() form.Visible)
+            Assert.AreEqual(Date.Today.ToString("(yyyy/MM/dd)"), Casella(form, "Label5").Text)
+            CType(Casella(form, "TabControl1"), TabControl).SelectedTab = Casella(form, "TabPage4")
+            AttendiLavoro(Casella(form, "BackgroundWorker4"), 200)
+            CType(Casella(form, "Button80"), Button).PerformClick()
+            Assert.AreEqual("(Mai)", Casella(form, "Label5").Text)
+        Finally
+            risposte.Stop()
+            Esci(principale)
+        End Try
+        Assert.AreEqual("0", Sqlite("Upgrade.mdb", "SELECT count(*) FROM Listini"))
+        Assert.AreEqual("00000000", Sqlite("Database.mdb", "SELECT Data FROM DateListini WHERE Listino='Marchon'"))
+    End Sub
+
+    ' Merce > Sfoglia Listini lists Listini, by supplier, in the table's columns.
+    <Test>
+    Public Sub SfogliaListiniMostraIListiniDeiFornitori()
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Sqlite("Upgrade.mdb", "INSERT INTO Listini (CODBAR,Linea,Modello,Calibro,Ponte,Asta,Colore,Tipologia,CODEST,PrezzoA,PrezzoV,Fornitore) VALUES " &
+               "('889652123456','Gucci','GG0010O','53','18','145','Nero','VISTA','GG0010O-001',120.5,250,'Kering')," &
+               "('8033000111222','Diesse','DS100','50','19','140','Blu','VISTA','DS100-C1',45.5,99,'Diesse')")
+        Try
+            Premi(principale, "SfogliaListiniToolStripMenuItem")
+            Dim griglia As DataGridView = Casella(Modulo("SfogliaListini"), "DataGridView1")
+            Assert.AreEqual({"Diesse|8033000111222|DS100-C1|45,5", "Kering|889652123456|GG0010O-001|120,5"},
+                            griglia.Rows.Cast(Of DataGridViewRow).Select(Function(r) String.Join("|", r.Cells(12).Value, r.Cells(1).Value, r.Cells(9).Value, r.Cells(10).Value)).ToArray())
+            Assert.AreEqual({}, messaggi.ToArray())
+        Finally
+            Esci(principale)
+        End Try
+    End Sub
+
     ' A page's site is loaded by its worker when the page is entered: the worker is let finish, the
     ' file chosen in the dialog (answered with the path given) and imported.
     Private Shared Sub Importa(ByVal form As Form, ByVal pagina As String, ByVal lavoro As String, ByVal percorso As String, ByVal scegli As String, ByVal percorsoScelto As String, ByVal importa As String)
