@@ -352,7 +352,78 @@ Partial Public Class ProveLAC
         AggiornaNumeroSchedaCliente()
     End Sub
 
+    Private Sub Button8_Click(sender As System.Object, e As System.EventArgs) Handles Button8.Click
+        SalvaProva(4, DateTimePicker4, TextBox45, TextBox46, TextBox47, TextBox49, TextBox51, TextBox44, TextBox59, TextBox62, TextBox55,
+                   TextBox65, TextBox66, TextBox70, TextBox74, TextBox75, TextBox43, TextBox76, TextBox77, TextBox54, TextBox78)
+    End Sub
 
+    Private Sub Button9_Click(sender As System.Object, e As System.EventArgs) Handles Button9.Click
+        SalvaProva(5, DateTimePicker5, TextBox81, TextBox82, TextBox83, TextBox89, TextBox93, TextBox80, TextBox96, TextBox97, TextBox95,
+                   TextBox98, TextBox99, TextBox100, TextBox101, TextBox102, TextBox79, TextBox103, TextBox104, TextBox94, TextBox105)
+    End Sub
+
+    Private Sub Button10_Click(sender As System.Object, e As System.EventArgs) Handles Button10.Click
+        SalvaProva(6, DateTimePicker6, TextBox108, TextBox109, TextBox110, TextBox112, TextBox114, TextBox107, TextBox117, TextBox118, TextBox116,
+                   TextBox119, TextBox120, TextBox121, TextBox122, TextBox123, TextBox106, TextBox124, TextBox125, TextBox115, TextBox126)
+    End Sub
+
+    ''' <summary>
+    ''' Saves trial Numero into ProvaLAC&lt;Numero&gt; for the current IDCliente and Pagina, as Button32,
+    ''' Button6 and Button7 save the first three: the row is updated when one exists and inserted
+    ''' otherwise. Caselle are the boxes of the columns ProduttoreD to NoteN, in the order the
+    ''' CaricaProva loaders fill them.
+    ''' </summary>
+    Private Sub SalvaProva(ByVal Numero As Integer, ByVal Data As DateTimePicker, ByVal ParamArray Caselle() As TextBox)
+        Dim Colonne() As String = {"ProduttoreD", "ModelloD", "SperaD", "CilindroD", "AsseD", "RBaseD", "DiametroD", "MaterialeD", "ADDizionaleD",
+                                   "ProduttoreS", "ModelloS", "SperaS", "CilindroS", "AsseS", "RBaseS", "DiametroS", "MaterialeS", "ADDizionaleS", "NoteN"}
+        If objConnection.State = ConnectionState.Closed Then
+            objConnection.Open()
+        End If
+        Dim Conta As New OleDbCommand("SELECT count(*) FROM ProvaLAC" & Numero & " WHERE Cliente=? AND Pagina=?", objConnection)
+        Conta.Parameters.AddWithValue("?", IDCliente)
+        Conta.Parameters.AddWithValue("?", Pagina)
+        Dim strSql As String
+        If CInt(Conta.ExecuteScalar()) > 0 Then
+            strSql = "UPDATE ProvaLAC" & Numero & " SET Prova=?," & String.Join("=?,", Colonne) & "=? WHERE Cliente=? AND Pagina=?"
+        Else
+            strSql = "INSERT INTO ProvaLAC" & Numero & " (Prova," & String.Join(",", Colonne) & ",Cliente,Pagina) VALUES (?" & String.Concat(Enumerable.Repeat(",?", Colonne.Length + 2)) & ")"
+        End If
+        Dim Salva As New OleDbCommand(strSql, objConnection)
+        Salva.Parameters.AddWithValue("?", Data.Value.Date)
+        For Each Casella As TextBox In Caselle
+            Salva.Parameters.AddWithValue("?", Casella.Text)
+        Next
+        Salva.Parameters.AddWithValue("?", IDCliente)
+        Salva.Parameters.AddWithValue("?", Pagina)
+        Salva.ExecuteNonQuery()
+        If objConnection.State = ConnectionState.Open Then
+            objConnection.Close()
+        End If
+
+        MsgBox("Prova " & Numero & " LAC Salvata!", MsgBoxStyle.Information)
+        AggiornaNumeroSchedaCliente()
+    End Sub
+
+    ''' <summary>
+    ''' The client card that opened the trials shows their number again on its Prove LAC button.
+    ''' </summary>
     Private Sub AggiornaNumeroSchedaCliente()
+        If SchedaCliente.Visible = True Then
+            SchedaCliente.NumeroProveLAC()
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' STAMPA: the six trials of the page (PrintDocument1) in the print preview, on the printer of
+    ''' the print options.
+    ''' </summary>
+    Private Sub Button24_Click(sender As System.Object, e As System.EventArgs) Handles Button24.Click
+        Principale.Audio("Click")
+        PrintPreviewDialog1 = New PrintPreviewDialog
+        PrintPreviewDialog1.Document = PrintDocument1
+        If Principale.TextBox8.Text <> "" Then
+            PrintPreviewDialog1.Document.PrinterSettings.PrinterName = Principale.TextBox8.Text
+        End If
+        PrintPreviewDialog1.ShowDialog()
     End Sub
 End Class

@@ -207,8 +207,8 @@ Partial Public Class ProveLAC
             Exit Sub
 
         Else
-            ' Answering Yes skips the shift, so nothing is deleted, yet the reload, online sync
-            ' and confirmation below still run.
+            ' Answering Yes deletes this trial alone and leaves its slot blank; No moves the later
+            ' trials up.
             If MsgBox("Vuoi lasciare la prova in bianco?", MsgBoxStyle.YesNo) <> vbYes Then
 
                 'CONTA NUMERO PAGINE PROVE TUTTE ELIMINATE
@@ -277,6 +277,11 @@ Partial Public Class ProveLAC
 
                 Next
 
+            Else
+                Comando95 = New OleDbCommand("DELETE FROM ProvaLAC" & numero & " WHERE Cliente=? AND Pagina=?", objConnection)
+                Comando95.Parameters.AddWithValue("?", IDCliente)
+                Comando95.Parameters.AddWithValue("?", Pagina)
+                Comando95.ExecuteNonQuery()
             End If
 
         End If

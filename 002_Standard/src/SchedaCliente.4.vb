@@ -118,7 +118,7 @@ Partial Public Class SchedaCliente
 
     End Sub
 
-    Private Sub NumeroProveLAC()
+    Friend Sub NumeroProveLAC()
 
         If objConnection.State = ConnectionState.Closed Then
             objConnection.Open()
