@@ -6,6 +6,141 @@ Imports NUnit.Framework
 <TestFixture>
 Public Class Oculista
 
+    ' The Oculista menu, shown by the program's option MenuOculista ("Entrambe": the optician's menus
+    ' and the oculist's) at the next start; behind the module check, which leaves it "(Mod Agg)" in
+    ' the demo. Dati Societari saved; Anagrafica Pazienti: two patients inserted (each opens its
+    ' card), searched, searched plus on an exam, modified, the privacy form printed, the mobile
+    ' numbers exported and a phone book imported as VCF, a card opened, a patient deleted.
+    <Test>
+    Public Sub MenuOculistaDatiSocietariEAnagraficaPazienti()
+        Dim cartella As String = Path.Combine(Application.StartupPath, "Rubrica")
+        If Directory.Exists(cartella) Then Directory.Delete(cartella, True)
+        Directory.CreateDirectory(cartella)
+        File.WriteAllText(Path.Combine(cartella, "Telefono.vcf"), "BEGIN:VCARD" & vbCrLf & "VERSION:2.1" & vbCrLf & "N:Verdi;Paolo;;;" & vbCrLf & "FN:Paolo Verdi" & vbCrLf & "TEL;CELL:3479876543" & vbCrLf & "END:VCARD" & vbCrLf)
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Accedi(messaggi)
+        Dim pdf As String()
+        Try
+            Assert.IsFalse(CType(Casella(principale, "OculistaToolStripMenuItem"), ToolStripMenuItem).Visible)
+            Sqlite("Database.mdb", "UPDATE TORVALIOOpzioni SET Stato1='Entrambe' WHERE Descrizione='MenuOculista'")
+            principale = Riavvia(principale)
+            Dim menu As ToolStripMenuItem = Casella(principale, "OculistaToolStripMenuItem")
+            Assert.IsTrue(menu.Visible AndAlso menu.Enabled AndAlso CType(Casella(principale, "ClientiToolStripMenuItem"), ToolStripMenuItem).Visible)
+            Assert.AreEqual("Oculista (Mod Agg)", menu.Text)
+            messaggi.Clear()
+            Programma.Premi(principale, "ToolStripMenuItem69") ' Dati Societari
+            Dim dati As Form = Modulo("DatiFatt")
+            Attendi(Function() dati.Visible)
+            Scrivi(dati, "TextBox1", "Studio Oculistico", "TextBox2", "Via Roma", "TextBox3", "1", "TextBox4", "50100", "TextBox5", "Firenze", "TextBox12", "FI", "TextBox6", "Italia", "TextBox7", "01234567890", "TextBox9", "01234567890")
+            Premi(dati, "Button1")
+            dati.Close()
+            ' Two new patients: the register gives way to InsCliente, whose SALVA opens the patient's card.
+            Programma.Premi(principale, "AnagraficaToolStripMenuItem")
+            Dim registro As Form = Nothing
+            For Each paziente As String() In {New String() {"Rossi", "Maria", "333123"}, New String() {"Bianchi", "Luca", ""}}
+                registro = Modulo("AnagraficaOculista")
+                Attendi(Function() registro.Visible)
+                Premi(registro, "Button1")
+                Dim nuovo As Form = Modulo("InsCliente")
+                Attendi(Function() nuovo.Visible)
+                Scrivi(nuovo, "TextBox2", paziente(0), "TextBox3", paziente(1), "TextBox17", "Firenze", "TextBox15", paziente(2))
+                Premi(nuovo, "Button1")
+                Dim card As Form = Modulo("SchedaPaziente")
+                Attendi(Function() card.Visible)
+                Assert.AreEqual(paziente(0) & " " & paziente(1), Casella(card, "TextBox1").Text & " " & Casella(card, "TextBox2").Text)
+                card.Close()
+            Next
+            registro = Modulo("AnagraficaOculista")
+            Attendi(Function() registro.Visible)
+            Dim griglia As DataGridView = Casella(registro, "DataGridView1")
+            Assert.AreEqual("Bianchi|Rossi", String.Join("|", griglia.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells(2).Value)))
+            ' Search plus: the patients whose objective exam has the text in the right cornea.
+            Sqlite("Database.mdb", "INSERT INTO OC_Esame_Obiettivo (IDCliente,IDRefrazione,Data,Cornea_OD) SELECT ID,0,'2024-03-01 00:00:00','Cheratocono' FROM Anagrafica WHERE Cognome='Bianchi'")
+            CType(Casella(registro, "RadioButtonRicEO"), RadioButton).Checked = True
+            CType(Casella(registro, "ComboBoxRicEO"), ComboBox).SelectedItem = "Cornea"
+            CType(Casella(registro, "ComboBoxRicEO_Occhio"), ComboBox).SelectedItem = "OD"
+            Scrivi(registro, "TextBox2", "cherato")
+            Premi(registro, "Button10")
+            Assert.AreEqual("Bianchi", String.Join("|", griglia.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells(2).Value)))
+            ' Search by surname, then modify the patient found.
+            CType(Casella(registro, "RadioButton2"), RadioButton).Checked = True
+            Scrivi(registro, "TextBox1", "Ros")
+            Premi(registro, "Button4")
+            Assert.AreEqual("Rossi Maria 333123", String.Join(" ", {2, 3, 6}.Select(Function(c) griglia.Item(c, 0).Value)))
+            Assert.AreEqual(1, griglia.RowCount)
+            Premi(registro, "Button2")
+            Dim modifica As Form = Modulo("ModCliente")
+            Attendi(Function() modifica.Visible)
+            Scrivi(modifica, "TextBox3", "Anna")
+            Premi(modifica, "Button1")
+            Assert.AreEqual("Anna", griglia.Item(3, 0).Value)
+            pdf = StampaPdf(Sub() Premi(registro, "Button25")) ' Stampa Modulo Privacy
+            ' The mobile numbers of the list as a VCF phone book, then a phone book imported.
+            Scrivi(registro, "TextBox1", "")
+            Premi(registro, "Button4")
+            CType(Casella(registro, "FolderBrowserDialog1"), FolderBrowserDialog).SelectedPath = cartella
+            ConDialoghi(Sub() Premi(registro, "Button19"))
+            ConDialoghi(Sub() Premi(registro, "Button20"), Path.Combine(cartella, "Telefono.vcf"))
+            Assert.AreEqual(3, griglia.RowCount)
+            ' A double click on a patient opens the patient's card; closing it brings the register back.
+            griglia.CurrentCell = griglia.Item(2, 1)
+            registro.GetType().GetMethod("DataGridView1_CellDoubleClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(registro, New Object() {griglia, New DataGridViewCellEventArgs(2, 1)})
+            Dim scheda As Form = Modulo("SchedaPaziente")
+            Attendi(Function() scheda.Visible)
+            Assert.AreEqual("Rossi Anna", Casella(scheda, "TextBox1").Text & " " & Casella(scheda, "TextBox2").Text)
+            scheda.Close()
+            registro = Modulo("AnagraficaOculista")
+            Attendi(Function() registro.Visible)
+            ' Delete, answered Yes.
+            griglia = Casella(registro, "DataGridView1")
+            griglia.CurrentCell = griglia.Item(2, 2)
+            Premi(registro, "Button3")
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual(1, pdf.Length)
+        Assert.AreEqual("Studio Oculistico", Sqlite("Database.mdb", "SELECT Nome FROM DatiFatture"))
+        Assert.AreEqual("Bianchi|Luca||Firenze" & vbLf & "Rossi|Anna|333123|Firenze", Sqlite("Database.mdb", "SELECT Cognome,Nome,Cell1,DomCitta FROM Anagrafica ORDER BY Cognome"))
+        Assert.AreEqual({"BEGIN:VCARD", "VERSION:2.1", "N:Rossi Anna;;;;", "FN:Rossi Anna", "TEL;CELLULARE:333123", "END:VCARD"}, File.ReadAllLines(Path.Combine(cartella, "Rubrica.vcf")))
+        Assert.AreEqual({"Dati salvati.", "Il cliente è stato inserito.", "Il cliente è stato inserito.", "I dati del cliente sono stati modificati.", "File creato.", "Importati 1 contatti dalla rubrica."},
+                        messaggi.Where(Function(m) Not m.EndsWith("?")).ToArray())
+        StringAssert.StartsWith("Eliminato il paziente  (Verdi Paolo)", Sqlite("Database.mdb", "SELECT Testo FROM Operazioni WHERE Testo LIKE 'Eliminato%'"))
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+    End Sub
+
+    ' The program closed and started again as its user does (the one active user is logged in by
+    ' itself), its message boxes answered as Accedi answers them: a question Yes.
+    Private Shared Function Riavvia(ByVal principale As Form) As Form
+        Chiudi(principale)
+        AzzeraModulo("Principale")
+        RispondiMessaggi(New List(Of String), DialogResult.Yes).Stop()
+        Return Avvia()
+    End Function
+
+    ' azione run while a timer confirms (OK) the dialogs it opens: a folder dialog on the folder
+    ' set beforehand, the file dialog on the file given, typed in, an input box on its proposal.
+    Private Shared Sub ConDialoghi(ByVal azione As Action, Optional ByVal file As String = Nothing)
+        Dim timer As New Timer With {.Interval = 100}
+        AddHandler timer.Tick, Sub()
+                                   For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                                       If Not f.Visible OrElse Not f.Modal OrElse f.GetType().Name = "MessageBoxForm" Then Continue For
+                                       Dim apri As Button = f.Controls.OfType(Of Button).FirstOrDefault(Function(b) b.Text = "Open")
+                                       If file Is Nothing OrElse apri Is Nothing Then
+                                           f.DialogResult = DialogResult.OK
+                                       Else
+                                           f.Controls.OfType(Of ComboBox).First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = file
+                                           apri.PerformClick()
+                                       End If
+                                   Next
+                               End Sub
+        timer.Start()
+        Try
+            azione()
+        Finally
+            timer.Stop()
+        End Try
+    End Sub
+
     ' The client card's Prove LAC and Liquidi LAC (SchedaCliente, Anagrafiche > Anagrafica Clienti):
     ' two of the six trials saved on page 1, the first deleted, the page printed; a solution saved.
     <Test>

@@ -284,7 +284,7 @@ esci_qua:                       If TelCell <> "" Then If TelCell.Contains(":+39"
     ''' <summary>
     ''' Returns 1 after inserting and 0 when a duplicate is found, so the caller can sum the
     ''' results. At least one phone must be non-empty, or the WHERE clause is left empty. The
-    ''' connection must already be open.
+    ''' connection is opened when closed (the patients' register calls it on this form's).
     ''' </summary>
     Public Function InsClienteDaRubrica(ByVal RagCli As String, ByVal NomeCli As String, ByVal CognomeCli As String, ByVal TelCell As String, ByVal TelHome As String, ByVal TelWork As String)
         Dim StrSqlRubrica As String = ""
@@ -311,6 +311,7 @@ esci_qua:                       If TelCell <> "" Then If TelCell.Contains(":+39"
                 If SqlQueTelCell <> "" Then StrSqlRubrica = StrSqlRubrica + SqlQueTelCell
             End If
         End If
+        If objConnection.State = ConnectionState.Closed Then objConnection.Open()
         Dim query As System.Data.OleDb.OleDbCommand
         Dim sql = "SELECT Count(*) FROM Anagrafica WHERE " & StrSqlRubrica
         query = New System.Data.OleDb.OleDbCommand(sql, objConnection)

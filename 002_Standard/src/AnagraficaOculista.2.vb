@@ -298,7 +298,7 @@ Partial Public Class AnagraficaOculista
         End If
     End Sub
 
-    Private Sub AnagraficaClienti_Shown(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub AnagraficaClienti_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
         TipoRicerca()
 
         If Principale.TextBoxREanagrafica.Text.Replace(" ", "") = "" Then

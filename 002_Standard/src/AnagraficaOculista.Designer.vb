@@ -23,6 +23,12 @@ Partial Class AnagraficaOculista
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Me.GroupBox3 = New System.Windows.Forms.GroupBox()
+        Me.Label1 = New System.Windows.Forms.Label()
+        Me.Label2 = New System.Windows.Forms.Label()
+        Me.Label4 = New System.Windows.Forms.Label()
+        Me.Label5 = New System.Windows.Forms.Label()
+        Me.Label6 = New System.Windows.Forms.Label()
+        Me.Label7 = New System.Windows.Forms.Label()
         Me.Panel3 = New System.Windows.Forms.Panel()
         Me.RadioButton19 = New System.Windows.Forms.RadioButton()
         Me.RadioButton18 = New System.Windows.Forms.RadioButton()
@@ -93,6 +99,8 @@ Partial Class AnagraficaOculista
         Me.GroupBox2.SuspendLayout()
         Me.GroupBox1.SuspendLayout()
         CType(Me.DataGridView1, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.GroupBox3.Controls.Add(Me.Label1)
+        Me.GroupBox3.Controls.Add(Me.RadioButton20)
         Me.GroupBox3.Controls.Add(Me.Panel3)
         Me.GroupBox3.Controls.Add(Me.RadioButton1)
         Me.GroupBox3.Controls.Add(Me.RadioButton2)
@@ -281,6 +289,18 @@ Partial Class AnagraficaOculista
         Me.Label3.Name = "Label3"
         Me.Label3.Size = New System.Drawing.Size(0, 17)
         Me.Label3.TabIndex = 386
+        Me.GroupBox2.Controls.Add(Me.Label7)
+        Me.GroupBox2.Controls.Add(Me.RadioButtonRicEO)
+        Me.GroupBox2.Controls.Add(Me.ComboBoxRicEO)
+        Me.GroupBox2.Controls.Add(Me.ComboBoxRicEO_Occhio)
+        Me.GroupBox2.Controls.Add(Me.RadioButtonRicAE)
+        Me.GroupBox2.Controls.Add(Me.ComboBoxRicAE)
+        Me.GroupBox2.Controls.Add(Me.ComboBoxRicAE_Occhio)
+        Me.GroupBox2.Controls.Add(Me.RadioButtonRicVO)
+        Me.GroupBox2.Controls.Add(Me.ComboBoxRicVO)
+        Me.GroupBox2.Controls.Add(Me.RadioButtonRicPrescrizione)
+        Me.GroupBox2.Controls.Add(Me.ComboBoxRicPrescrizione)
+        Me.GroupBox2.Controls.Add(Me.Label6)
         Me.GroupBox2.Controls.Add(Me.Button11)
         Me.GroupBox2.Controls.Add(Me.TextBox2)
         Me.GroupBox2.Controls.Add(Me.Button10)
@@ -296,6 +316,7 @@ Partial Class AnagraficaOculista
         Me.Button11.Name = "Button11"
         Me.Button11.Size = New System.Drawing.Size(40, 37)
         Me.Button11.TabIndex = 382
+        Me.Button11.Text = "?"
         Me.Button11.UseVisualStyleBackColor = True
         Me.TextBox2.Location = New System.Drawing.Point(29, 158)
         Me.TextBox2.Margin = New System.Windows.Forms.Padding(4)
@@ -322,31 +343,33 @@ Partial Class AnagraficaOculista
         Me.GroupBox1.Padding = New System.Windows.Forms.Padding(4)
         Me.GroupBox1.Size = New System.Drawing.Size(364, 76)
         Me.GroupBox1.TabIndex = 398
+        Me.GroupBox1.Text = "Nomi della rubrica da importare"
         Me.GroupBox1.TabStop = False
         Me.RadioButton8.AutoSize = True
-        Me.RadioButton8.Location = New System.Drawing.Point(8, 48)
+        Me.RadioButton8.Location = New System.Drawing.Point(236, 30)
         Me.RadioButton8.Margin = New System.Windows.Forms.Padding(4)
         Me.RadioButton8.Name = "RadioButton8"
         Me.RadioButton8.Size = New System.Drawing.Size(101, 21)
         Me.RadioButton8.TabIndex = 3
-        Me.RadioButton8.Text = "Ordinazioni"
+        Me.RadioButton8.Text = "Ragione Sociale"
         Me.RadioButton8.UseVisualStyleBackColor = True
         Me.RadioButton7.AutoSize = True
         Me.RadioButton7.ForeColor = System.Drawing.SystemColors.ControlText
-        Me.RadioButton7.Location = New System.Drawing.Point(236, 23)
+        Me.RadioButton7.Location = New System.Drawing.Point(122, 30)
         Me.RadioButton7.Margin = New System.Windows.Forms.Padding(4)
         Me.RadioButton7.Name = "RadioButton7"
         Me.RadioButton7.Size = New System.Drawing.Size(115, 21)
         Me.RadioButton7.TabIndex = 2
-        Me.RadioButton7.Text = "Rate Scadute"
+        Me.RadioButton7.Text = "Nome Cognome"
         Me.RadioButton7.UseVisualStyleBackColor = True
         Me.RadioButton6.AutoSize = True
-        Me.RadioButton6.Location = New System.Drawing.Point(119, 23)
+        Me.RadioButton6.Checked = True
+        Me.RadioButton6.Location = New System.Drawing.Point(8, 30)
         Me.RadioButton6.Margin = New System.Windows.Forms.Padding(4)
         Me.RadioButton6.Name = "RadioButton6"
         Me.RadioButton6.Size = New System.Drawing.Size(98, 21)
         Me.RadioButton6.TabIndex = 1
-        Me.RadioButton6.Text = "Rate Attive"
+        Me.RadioButton6.Text = "Cognome Nome"
         Me.RadioButton6.UseVisualStyleBackColor = True
         Me.PrintPreviewDialog1.AutoScrollMargin = New System.Drawing.Size(0, 0)
         Me.PrintPreviewDialog1.AutoScrollMinSize = New System.Drawing.Size(0, 0)
@@ -435,180 +458,226 @@ Partial Class AnagraficaOculista
         Me.Column10.Name = "Column10"
         Me.Column10.ReadOnly = True
         '
-        'ComboBoxRicAE
+        'Label7
         '
-        Me.ComboBoxRicAE.Location = New System.Drawing.Point(12, 958)
-        Me.ComboBoxRicAE.Name = "ComboBoxRicAE"
-        Me.ComboBoxRicAE.Size = New System.Drawing.Size(140, 21)
-        Me.ComboBoxRicAE.TabIndex = 900
+        Me.Label7.AutoSize = True
+        Me.Label7.Location = New System.Drawing.Point(17, 22)
+        Me.Label7.Name = "Label7"
+        Me.Label7.Text = "Ulteriore filtro di ricerca"
         '
-        'ComboBoxRicAE_Occhio
+        'RadioButtonRicEO
         '
-        Me.ComboBoxRicAE_Occhio.Location = New System.Drawing.Point(162, 958)
-        Me.ComboBoxRicAE_Occhio.Name = "ComboBoxRicAE_Occhio"
-        Me.ComboBoxRicAE_Occhio.Size = New System.Drawing.Size(140, 21)
-        Me.ComboBoxRicAE_Occhio.TabIndex = 901
+        Me.RadioButtonRicEO.AutoSize = True
+        Me.RadioButtonRicEO.Location = New System.Drawing.Point(17, 41)
+        Me.RadioButtonRicEO.Name = "RadioButtonRicEO"
+        Me.RadioButtonRicEO.TabIndex = 375
+        Me.RadioButtonRicEO.Text = "Esame Obiettivo"
+        Me.RadioButtonRicEO.UseVisualStyleBackColor = True
         '
         'ComboBoxRicEO
         '
-        Me.ComboBoxRicEO.Location = New System.Drawing.Point(312, 958)
+        Me.ComboBoxRicEO.FormattingEnabled = True
+        Me.ComboBoxRicEO.Location = New System.Drawing.Point(160, 39)
         Me.ComboBoxRicEO.Name = "ComboBoxRicEO"
-        Me.ComboBoxRicEO.Size = New System.Drawing.Size(140, 21)
-        Me.ComboBoxRicEO.TabIndex = 902
+        Me.ComboBoxRicEO.Size = New System.Drawing.Size(120, 24)
+        Me.ComboBoxRicEO.TabIndex = 376
         '
         'ComboBoxRicEO_Occhio
         '
-        Me.ComboBoxRicEO_Occhio.Location = New System.Drawing.Point(462, 958)
+        Me.ComboBoxRicEO_Occhio.FormattingEnabled = True
+        Me.ComboBoxRicEO_Occhio.Location = New System.Drawing.Point(288, 39)
         Me.ComboBoxRicEO_Occhio.Name = "ComboBoxRicEO_Occhio"
-        Me.ComboBoxRicEO_Occhio.Size = New System.Drawing.Size(140, 21)
-        Me.ComboBoxRicEO_Occhio.TabIndex = 903
+        Me.ComboBoxRicEO_Occhio.Size = New System.Drawing.Size(56, 24)
+        Me.ComboBoxRicEO_Occhio.TabIndex = 377
         '
-        'ComboBoxRicPrescrizione
+        'RadioButtonRicAE
         '
-        Me.ComboBoxRicPrescrizione.Location = New System.Drawing.Point(612, 958)
-        Me.ComboBoxRicPrescrizione.Name = "ComboBoxRicPrescrizione"
-        Me.ComboBoxRicPrescrizione.Size = New System.Drawing.Size(140, 21)
-        Me.ComboBoxRicPrescrizione.TabIndex = 904
+        Me.RadioButtonRicAE.AutoSize = True
+        Me.RadioButtonRicAE.Location = New System.Drawing.Point(17, 65)
+        Me.RadioButtonRicAE.Name = "RadioButtonRicAE"
+        Me.RadioButtonRicAE.TabIndex = 378
+        Me.RadioButtonRicAE.Text = "Altri Esami"
+        Me.RadioButtonRicAE.UseVisualStyleBackColor = True
+        '
+        'ComboBoxRicAE
+        '
+        Me.ComboBoxRicAE.FormattingEnabled = True
+        Me.ComboBoxRicAE.Location = New System.Drawing.Point(160, 63)
+        Me.ComboBoxRicAE.Name = "ComboBoxRicAE"
+        Me.ComboBoxRicAE.Size = New System.Drawing.Size(120, 24)
+        Me.ComboBoxRicAE.TabIndex = 379
+        '
+        'ComboBoxRicAE_Occhio
+        '
+        Me.ComboBoxRicAE_Occhio.FormattingEnabled = True
+        Me.ComboBoxRicAE_Occhio.Location = New System.Drawing.Point(288, 63)
+        Me.ComboBoxRicAE_Occhio.Name = "ComboBoxRicAE_Occhio"
+        Me.ComboBoxRicAE_Occhio.Size = New System.Drawing.Size(56, 24)
+        Me.ComboBoxRicAE_Occhio.TabIndex = 380
+        '
+        'RadioButtonRicVO
+        '
+        Me.RadioButtonRicVO.AutoSize = True
+        Me.RadioButtonRicVO.Location = New System.Drawing.Point(17, 89)
+        Me.RadioButtonRicVO.Name = "RadioButtonRicVO"
+        Me.RadioButtonRicVO.TabIndex = 381
+        Me.RadioButtonRicVO.Text = "Visita Ortottica"
+        Me.RadioButtonRicVO.UseVisualStyleBackColor = True
         '
         'ComboBoxRicVO
         '
-        Me.ComboBoxRicVO.Location = New System.Drawing.Point(762, 958)
+        Me.ComboBoxRicVO.FormattingEnabled = True
+        Me.ComboBoxRicVO.Location = New System.Drawing.Point(160, 87)
         Me.ComboBoxRicVO.Name = "ComboBoxRicVO"
-        Me.ComboBoxRicVO.Size = New System.Drawing.Size(140, 21)
-        Me.ComboBoxRicVO.TabIndex = 905
+        Me.ComboBoxRicVO.Size = New System.Drawing.Size(184, 24)
+        Me.ComboBoxRicVO.TabIndex = 383
+        '
+        'RadioButtonRicPrescrizione
+        '
+        Me.RadioButtonRicPrescrizione.AutoSize = True
+        Me.RadioButtonRicPrescrizione.Location = New System.Drawing.Point(17, 113)
+        Me.RadioButtonRicPrescrizione.Name = "RadioButtonRicPrescrizione"
+        Me.RadioButtonRicPrescrizione.TabIndex = 384
+        Me.RadioButtonRicPrescrizione.Text = "Prescrizione"
+        Me.RadioButtonRicPrescrizione.UseVisualStyleBackColor = True
+        '
+        'ComboBoxRicPrescrizione
+        '
+        Me.ComboBoxRicPrescrizione.FormattingEnabled = True
+        Me.ComboBoxRicPrescrizione.Location = New System.Drawing.Point(160, 109)
+        Me.ComboBoxRicPrescrizione.Name = "ComboBoxRicPrescrizione"
+        Me.ComboBoxRicPrescrizione.Size = New System.Drawing.Size(120, 24)
+        Me.ComboBoxRicPrescrizione.TabIndex = 385
+        '
+        'Label6
+        '
+        Me.Label6.AutoSize = True
+        Me.Label6.Location = New System.Drawing.Point(29, 139)
+        Me.Label6.Name = "Label6"
+        Me.Label6.Text = "Testo da cercare :"
+        '
+        'Label1
+        '
+        Me.Label1.AutoSize = True
+        Me.Label1.Location = New System.Drawing.Point(20, 106)
+        Me.Label1.Name = "Label1"
+        Me.Label1.Text = "Inserisci il testo per la ricerca :"
+        '
+        'RadioButton20
+        '
+        Me.RadioButton20.AutoSize = True
+        Me.RadioButton20.Location = New System.Drawing.Point(195, 20)
+        Me.RadioButton20.Name = "RadioButton20"
+        Me.RadioButton20.TabIndex = 387
+        Me.RadioButton20.Text = "Codice"
+        Me.RadioButton20.UseVisualStyleBackColor = True
+        '
+        'Button18
+        '
+        Me.Button18.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Button18.Location = New System.Drawing.Point(1057, 108)
+        Me.Button18.Name = "Button18"
+        Me.Button18.Size = New System.Drawing.Size(212, 49)
+        Me.Button18.TabIndex = 900
+        Me.Button18.Text = "RICERCA PER ANNO DI NASCITA"
+        Me.Button18.UseVisualStyleBackColor = True
+        '
+        'Label2
+        '
+        Me.Label2.AutoSize = True
+        Me.Label2.Location = New System.Drawing.Point(1057, 167)
+        Me.Label2.Name = "Label2"
+        Me.Label2.Text = "Nati dal"
         '
         'NumericUpDown1
         '
-        Me.NumericUpDown1.Location = New System.Drawing.Point(912, 958)
+        Me.NumericUpDown1.Location = New System.Drawing.Point(1118, 165)
+        Me.NumericUpDown1.Maximum = New Decimal(New Integer() {3000, 0, 0, 0})
         Me.NumericUpDown1.Name = "NumericUpDown1"
-        Me.NumericUpDown1.Size = New System.Drawing.Size(140, 20)
+        Me.NumericUpDown1.Size = New System.Drawing.Size(65, 22)
         Me.NumericUpDown1.TabIndex = 906
+        '
+        'Label4
+        '
+        Me.Label4.AutoSize = True
+        Me.Label4.Location = New System.Drawing.Point(1189, 167)
+        Me.Label4.Name = "Label4"
+        Me.Label4.Text = "al"
         '
         'NumericUpDown2
         '
-        Me.NumericUpDown2.Location = New System.Drawing.Point(1062, 958)
+        Me.NumericUpDown2.Location = New System.Drawing.Point(1206, 165)
+        Me.NumericUpDown2.Maximum = New Decimal(New Integer() {3000, 0, 0, 0})
         Me.NumericUpDown2.Name = "NumericUpDown2"
-        Me.NumericUpDown2.Size = New System.Drawing.Size(140, 20)
+        Me.NumericUpDown2.Size = New System.Drawing.Size(65, 22)
         Me.NumericUpDown2.TabIndex = 907
         '
         'CheckBoxPrivacyB
         '
         Me.CheckBoxPrivacyB.AutoSize = True
-        Me.CheckBoxPrivacyB.Location = New System.Drawing.Point(1212, 958)
+        Me.CheckBoxPrivacyB.Location = New System.Drawing.Point(1277, 178)
         Me.CheckBoxPrivacyB.Name = "CheckBoxPrivacyB"
         Me.CheckBoxPrivacyB.TabIndex = 908
-        Me.CheckBoxPrivacyB.Text = "CheckBoxPrivacyB"
+        Me.CheckBoxPrivacyB.Text = "Modulo in bianco"
         Me.CheckBoxPrivacyB.UseVisualStyleBackColor = True
         '
-        'RadioButton20
+        'PictureBox8
         '
-        Me.RadioButton20.AutoSize = True
-        Me.RadioButton20.Location = New System.Drawing.Point(12, 987)
-        Me.RadioButton20.Name = "RadioButton20"
-        Me.RadioButton20.TabIndex = 909
-        Me.RadioButton20.Text = "RadioButton20"
-        Me.RadioButton20.UseVisualStyleBackColor = True
+        Me.PictureBox8.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.PictureBox8.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.PictureBox8.Location = New System.Drawing.Point(1370, 206)
+        Me.PictureBox8.Name = "PictureBox8"
+        Me.PictureBox8.Size = New System.Drawing.Size(32, 32)
+        Me.PictureBox8.TabIndex = 909
+        Me.PictureBox8.TabStop = False
         '
-        'RadioButtonRicAE
+        'Label5
         '
-        Me.RadioButtonRicAE.AutoSize = True
-        Me.RadioButtonRicAE.Location = New System.Drawing.Point(162, 987)
-        Me.RadioButtonRicAE.Name = "RadioButtonRicAE"
-        Me.RadioButtonRicAE.TabIndex = 910
-        Me.RadioButtonRicAE.Text = "RadioButtonRicAE"
-        Me.RadioButtonRicAE.UseVisualStyleBackColor = True
-        '
-        'RadioButtonRicEO
-        '
-        Me.RadioButtonRicEO.AutoSize = True
-        Me.RadioButtonRicEO.Location = New System.Drawing.Point(312, 987)
-        Me.RadioButtonRicEO.Name = "RadioButtonRicEO"
-        Me.RadioButtonRicEO.TabIndex = 911
-        Me.RadioButtonRicEO.Text = "RadioButtonRicEO"
-        Me.RadioButtonRicEO.UseVisualStyleBackColor = True
-        '
-        'RadioButtonRicPrescrizione
-        '
-        Me.RadioButtonRicPrescrizione.AutoSize = True
-        Me.RadioButtonRicPrescrizione.Location = New System.Drawing.Point(462, 987)
-        Me.RadioButtonRicPrescrizione.Name = "RadioButtonRicPrescrizione"
-        Me.RadioButtonRicPrescrizione.TabIndex = 912
-        Me.RadioButtonRicPrescrizione.Text = "RadioButtonRicPrescrizione"
-        Me.RadioButtonRicPrescrizione.UseVisualStyleBackColor = True
-        '
-        'RadioButtonRicVO
-        '
-        Me.RadioButtonRicVO.AutoSize = True
-        Me.RadioButtonRicVO.Location = New System.Drawing.Point(612, 987)
-        Me.RadioButtonRicVO.Name = "RadioButtonRicVO"
-        Me.RadioButtonRicVO.TabIndex = 913
-        Me.RadioButtonRicVO.Text = "RadioButtonRicVO"
-        Me.RadioButtonRicVO.UseVisualStyleBackColor = True
-        '
-        'Button18
-        '
-        Me.Button18.Location = New System.Drawing.Point(762, 987)
-        Me.Button18.Name = "Button18"
-        Me.Button18.Size = New System.Drawing.Size(140, 23)
-        Me.Button18.TabIndex = 914
-        Me.Button18.Text = "Button18"
-        Me.Button18.UseVisualStyleBackColor = True
+        Me.Label5.AutoSize = True
+        Me.Label5.Location = New System.Drawing.Point(1277, 214)
+        Me.Label5.Name = "Label5"
+        Me.Label5.Text = "Testo del GDPR"
         '
         'Button19
         '
-        Me.Button19.Location = New System.Drawing.Point(912, 987)
+        Me.Button19.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Button19.Location = New System.Drawing.Point(16, 879)
         Me.Button19.Name = "Button19"
-        Me.Button19.Size = New System.Drawing.Size(140, 23)
-        Me.Button19.TabIndex = 915
-        Me.Button19.Text = "Button19"
+        Me.Button19.Size = New System.Drawing.Size(195, 68)
+        Me.Button19.TabIndex = 910
+        Me.Button19.Text = "ESPORTA I CELLULARI IN RUBRICA (VCF)"
         Me.Button19.UseVisualStyleBackColor = True
         '
         'Button20
         '
-        Me.Button20.Location = New System.Drawing.Point(1062, 987)
+        Me.Button20.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Button20.Location = New System.Drawing.Point(591, 879)
         Me.Button20.Name = "Button20"
-        Me.Button20.Size = New System.Drawing.Size(140, 23)
-        Me.Button20.TabIndex = 916
-        Me.Button20.Text = "Button20"
+        Me.Button20.Size = New System.Drawing.Size(195, 68)
+        Me.Button20.TabIndex = 911
+        Me.Button20.Text = "IMPORTA UNA RUBRICA (VCF)"
         Me.Button20.UseVisualStyleBackColor = True
-        '
-        'PictureBox8
-        '
-        Me.PictureBox8.Location = New System.Drawing.Point(1212, 987)
-        Me.PictureBox8.Name = "PictureBox8"
-        Me.PictureBox8.Size = New System.Drawing.Size(32, 32)
-        Me.PictureBox8.TabIndex = 917
-        Me.PictureBox8.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         '
         'Panel5
         '
-        Me.Panel5.Location = New System.Drawing.Point(12, 1027)
+        Me.Panel5.Location = New System.Drawing.Point(800, 879)
         Me.Panel5.Name = "Panel5"
-        Me.Panel5.Size = New System.Drawing.Size(140, 40)
+        Me.Panel5.Size = New System.Drawing.Size(10, 10)
         Me.Panel5.TabIndex = 918
+        Me.Panel5.Visible = False
         '
         'OpenFileDialog1
         '
         Me.OpenFileDialog1.FileName = "OpenFileDialog1"
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.AutoScroll = True
+        Me.ClientSize = New System.Drawing.Size(1420, 960)
         Me.BackColor = System.Drawing.SystemColors.GradientInactiveCaption
-        Me.Controls.Add(Me.RadioButtonRicPrescrizione)
-        Me.Controls.Add(Me.RadioButtonRicVO)
-        Me.Controls.Add(Me.RadioButtonRicAE)
-        Me.Controls.Add(Me.RadioButtonRicEO)
-        Me.Controls.Add(Me.ComboBoxRicEO)
         Me.Controls.Add(Me.Button20)
         Me.Controls.Add(Me.Panel5)
         Me.Controls.Add(Me.CheckBoxPrivacyB)
-        Me.Controls.Add(Me.RadioButton20)
         Me.Controls.Add(Me.NumericUpDown1)
         Me.Controls.Add(Me.NumericUpDown2)
-        Me.Controls.Add(Me.ComboBoxRicAE_Occhio)
-        Me.Controls.Add(Me.ComboBoxRicEO_Occhio)
-        Me.Controls.Add(Me.ComboBoxRicPrescrizione)
-        Me.Controls.Add(Me.ComboBoxRicVO)
-        Me.Controls.Add(Me.ComboBoxRicAE)
         Me.Controls.Add(Me.Button18)
         Me.Controls.Add(Me.Button19)
         Me.Controls.Add(Me.PictureBox8)
@@ -622,6 +691,9 @@ Partial Class AnagraficaOculista
         Me.Controls.Add(Me.Button2)
         Me.Controls.Add(Me.Button1)
         Me.Controls.Add(Me.Label3)
+        Me.Controls.Add(Me.Label2)
+        Me.Controls.Add(Me.Label4)
+        Me.Controls.Add(Me.Label5)
         Me.Controls.Add(Me.GroupBox2)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.Fixed3D
         Me.Name = "AnagraficaOculista"
@@ -664,4 +736,10 @@ Partial Class AnagraficaOculista
     Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
     Friend WithEvents GroupBox3 As System.Windows.Forms.GroupBox
     Friend WithEvents PictureBox8 As System.Windows.Forms.PictureBox
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents Label7 As System.Windows.Forms.Label
 End Class

@@ -373,6 +373,18 @@ Partial Public Class Principale
             Catch ex As Exception
             End Try
 
+            Try
+                TestoSql = "SELECT Stato1 FROM TORVALIOOpzioni WHERE Descrizione='MenuOculista'"
+                objCommand = New OleDbCommand(TestoSql, objConnection2)
+                objdata = objCommand.ExecuteReader
+                objdata.Read()
+                Dim MenuOculista As String = objdata(0)
+                objdata.Close()
+
+                TextBoxMenuOculista.Text = MenuOculista
+            Catch ex As Exception
+            End Try
+
             If objConnection2.State = ConnectionState.Open Then
                 objConnection2.Close()
             End If
