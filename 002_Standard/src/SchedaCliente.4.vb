@@ -118,7 +118,7 @@ Partial Public Class SchedaCliente
 
     End Sub
 
-    Private Sub NumeroProveLAC()
+    Friend Sub NumeroProveLAC()
         ' The LAC trials (ProveLAC) are kept in the Access file on both storages.
         Dim objConnection As Common.DbConnection = ConnessioneAccess()
 
