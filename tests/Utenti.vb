@@ -553,6 +553,83 @@ Public Class Utenti
         End Try
     End Sub
 
+    ' Opzioni > Database > Esporta copies the database to the folder picked; Importa brings that copy
+    ' back in place of the database in use (kept aside as Database<time>Import.mdb), and the client
+    ' pictures from the Pics folder picked. What was deleted after the export is there again.
+    <Test>
+    Public Sub EsportaEImportaIlDatabase()
+        Dim cartella As String = Path.Combine(Application.StartupPath, "Esportazioni")
+        If Directory.Exists(cartella) Then Directory.Delete(cartella, True)
+        Directory.CreateDirectory(Path.Combine(cartella, "Pics"))
+        File.WriteAllText(Path.Combine(cartella, "Pics", "Rossi.jpg"), "foto")
+        If Directory.Exists(Path.Combine(Application.StartupPath, "Pics")) Then Directory.Delete(Path.Combine(Application.StartupPath, "Pics"), True)
+        For Each vecchia As String In Directory.GetFiles(Application.StartupPath, "Database*Import.mdb")
+            File.Delete(vecchia)
+        Next
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Accedi(messaggi)
+        Dim copia As String
+        Try
+            Sqlite("Database.mdb", "INSERT INTO Anagrafica (RagioneSociale,Cognome,Nome) VALUES ('','Rossi','Maria')")
+            Premi(principale, "EsportaToolStripMenuItem")
+            Dim esporta As Form = Modulo("Backup")
+            Attendi(Function() esporta.Visible)
+            CType(Casella(esporta, "FolderBrowserDialog1"), FolderBrowserDialog).SelectedPath = cartella
+            ConDialoghi(Sub() CType(Casella(esporta, "Button1"), Button).PerformClick())
+            Assert.AreEqual({"I Dati sono stati copiati nella directory : " & cartella}, messaggi.ToArray())
+            copia = Directory.GetFiles(cartella, "Database*.mdb").Single()
+            Sqlite("Database.mdb", "DELETE FROM Anagrafica")
+            messaggi.Clear()
+            Premi(principale, "ImportaToolStripMenuItem")
+            Dim importa As Form = Modulo("ImportDB")
+            Attendi(Function() importa.Visible)
+            CType(Casella(importa, "OpenFileDialog1"), OpenFileDialog).FileName = copia
+            CType(Casella(importa, "FolderBrowserDialog1"), FolderBrowserDialog).SelectedPath = Path.Combine(cartella, "Pics")
+            ConDialoghi(Sub() CType(Casella(importa, "Button1"), Button).PerformClick())
+            Assert.AreEqual({"ATTENZIONE !!!" & vbCr & "Importando questi dati si sovrascriveranno i dati attualmente in uso." & vbCr & "PROCEDERE?", "I dati sono stati importati.",
+                             "Importare anche la cartella immagini clienti?", "Importazione delle immagini completata."}, messaggi.ToArray())
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual("Rossi", Sqlite("Database.mdb", "SELECT group_concat(Cognome) FROM Anagrafica"))
+        Assert.AreEqual("", Sqlite(Path.GetFileName(Directory.GetFiles(Application.StartupPath, "Database*Import.mdb").Single()), "SELECT group_concat(Cognome) FROM Anagrafica"))
+        ' The export's log row went to the database after its copy was made, so the import drops it.
+        Assert.AreEqual("Importato DB .mdb|Importata Cartella Pics", Sqlite("Database.mdb", "SELECT group_concat(Testo,'|') FROM Operazioni WHERE Testo LIKE 'Effettuato%' OR Testo LIKE 'Importat%'"))
+        Assert.AreEqual("foto", File.ReadAllText(Path.Combine(Application.StartupPath, "Pics", "Rossi.jpg")))
+    End Sub
+
+    ' The same on MariaDB: Importa first takes a .sql copy of the remote database (here made with
+    ' the server's own dump tool, as Esporta makes it with mysqldump.exe, which this machine lacks),
+    ' drops the remote tables, makes them again and fills them from the copy; the .mdb step is
+    ' cancelled (no file picked) and the pictures left.
+    <Test>
+    Public Sub ImportaSuMySqlRiportaLaCopiaSql()
+        Dim copia As String = Path.Combine(Application.StartupPath, "Esportazioni", "Remoto.sql")
+        Directory.CreateDirectory(Path.GetDirectoryName(copia))
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Accedi(messaggi)
+        Try
+            Remoto(principale, messaggi, Amministratore & ";INSERT INTO Anagrafica (RagioneSociale,Cognome,Nome) VALUES ('','Rossi','Maria')")
+            Using dump As Process = Process.Start(New ProcessStartInfo("mariadb-dump", "--host=127.0.0.1 --user=ottica --password=ottica --skip-extended-insert contabilita -r """ & copia & """") With {.UseShellExecute = False})
+                dump.WaitForExit()
+                Assert.AreEqual(0, dump.ExitCode)
+            End Using
+            Magazzino.MySqlEsegui("DELETE FROM Anagrafica")
+            Premi(principale, "ImportaToolStripMenuItem")
+            Dim importa As Form = Modulo("ImportDB")
+            Attendi(Function() importa.Visible)
+            CType(Casella(importa, "OpenFileDialog2"), OpenFileDialog).FileName = copia
+            ConDialoghi(Sub() CType(Casella(importa, "Button1"), Button).PerformClick(), DialogResult.No)
+            Assert.AreEqual({"1) Importare il file .sql", "Importazione Terminata.", "Importazione Remota Terminata.", "2) Importare il file .mdb",
+                             "Operazione Annullata!" & vbCr & "I dati non sono stati importati.", "Importare anche la cartella immagini clienti?"}, messaggi.ToArray())
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual("Rossi|Maria", Leggi(True, "SELECT Cognome,Nome FROM Anagrafica"))
+        Assert.AreEqual("Mario|Amministratore", Leggi(True, "SELECT Nome,Ruolo FROM Utente"))
+        Assert.AreEqual("Importato DB .sql", Sqlite("Database.mdb", "SELECT Testo FROM Operazioni WHERE Testo LIKE 'Importato%'"))
+    End Sub
+
     ' azione run while a timer confirms (OK) the file and folder dialogs it opens, on what the test
     ' set in them or on the file given, typed in; the questions that follow a dialog are answered dopo.
     Private Shared Sub ConDialoghi(ByVal azione As Action, Optional ByVal dopo As DialogResult = DialogResult.Yes, Optional ByVal file As String = Nothing)

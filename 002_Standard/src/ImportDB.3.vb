@@ -251,7 +251,16 @@ Err_:
 
 
 
+    ''' <summary>
+    ''' The remote tables that Elimina dropped, made again empty from the schema of the remote
+    ''' database shipped beside the program, so that the dump's INSERTs find them.
+    ''' </summary>
     Private Sub CREA2()
+        Dim mConnection As New MySqlConnection("Data Source=" + Principale.TextBoxiIndirizzo.Text + ";Database=" + Principale.TextBoxiDatabase.Text + ";User=" + Principale.TextBoxiUser.Text + ";Password=" + Principale.TextBoxiPassword.Text + ";Connect Timeout=30;")
+        If mConnection.State = ConnectionState.Closed Then mConnection.Open()
+        Dim mComm As New MySqlCommand(System.IO.File.ReadAllText(Application.StartupPath & "\MySql\contabilita.sql"), mConnection)
+        mComm.ExecuteNonQuery()
+        If mConnection.State = ConnectionState.Open Then mConnection.Close()
     End Sub
 
     ''' <summary>
