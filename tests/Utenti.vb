@@ -630,6 +630,32 @@ Public Class Utenti
         Assert.AreEqual("Importato DB .sql", Sqlite("Database.mdb", "SELECT Testo FROM Operazioni WHERE Testo LIKE 'Importato%'"))
     End Sub
 
+    ' Opzioni > Database > Sincronizza: the clients of another copy of the database, picked with
+    ' Sfoglia, that this one lacks are added with their data; those already here are left.
+    <Test>
+    Public Sub SincronizzaAggiungeIClientiCheMancano()
+        Dim altro As String = Path.Combine(Application.StartupPath, "Postazione2", "Database.mdb")
+        Directory.CreateDirectory(Path.GetDirectoryName(altro))
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Accedi(messaggi)
+        Try
+            Sqlite("Database.mdb", "INSERT INTO Anagrafica (RagioneSociale,Cognome,Nome,Tel1) VALUES ('','Rossi','Maria','055111')")
+            File.Copy(Path.Combine(Application.StartupPath, "Database.mdb"), altro, True)
+            Sqlite(Path.Combine("Postazione2", "Database.mdb"), "INSERT INTO Anagrafica (RagioneSociale,Cognome,Nome,Tel1,DomCitta) VALUES ('','Bianchi','Luca','055222','Prato')")
+            Premi(principale, "SincronizzaToolStripMenuItem")
+            Dim sincronizza As Form = Modulo("SincronizzaDB")
+            Attendi(Function() sincronizza.Visible)
+            ConDialoghi(Sub() CType(Casella(sincronizza, "Button1"), Button).PerformClick(), file:=altro)
+            Assert.AreEqual(altro, Casella(sincronizza, "TextBox1").Text)
+            CType(Casella(sincronizza, "Button2"), Button).PerformClick()
+            Assert.AreEqual({"Sincronizzazione terminata." & vbCr & "1 clienti aggiunti."}, messaggi.ToArray())
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual("Rossi|Maria|055111|" & vbLf & "Bianchi|Luca|055222|Prato", Sqlite("Database.mdb", "SELECT Cognome,Nome,Tel1,DomCitta FROM Anagrafica ORDER BY ID"))
+        StringAssert.EndsWith("Postazione2/Database.mdb: 1 clienti aggiunti", Sqlite("Database.mdb", "SELECT Testo FROM Operazioni WHERE Testo LIKE 'Sincronizzato%'"))
+    End Sub
+
     ' azione run while a timer confirms (OK) the file and folder dialogs it opens, on what the test
     ' set in them or on the file given, typed in; the questions that follow a dialog are answered dopo.
     Private Shared Sub ConDialoghi(ByVal azione As Action, Optional ByVal dopo As DialogResult = DialogResult.Yes, Optional ByVal file As String = Nothing)
