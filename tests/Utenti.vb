@@ -596,6 +596,7 @@ Public Class Utenti
         ' The export's log row went to the database after its copy was made, so the import drops it.
         Assert.AreEqual("Importato DB .mdb|Importata Cartella Pics", Sqlite("Database.mdb", "SELECT group_concat(Testo,'|') FROM Operazioni WHERE Testo LIKE 'Effettuato%' OR Testo LIKE 'Importat%'"))
         Assert.AreEqual("foto", File.ReadAllText(Path.Combine(Application.StartupPath, "Pics", "Rossi.jpg")))
+        Directory.Delete(Path.Combine(Application.StartupPath, "Pics"), True)
     End Sub
 
     ' The same on MariaDB: Importa first takes a .sql copy of the remote database (here made with
@@ -654,6 +655,50 @@ Public Class Utenti
         End Try
         Assert.AreEqual("Rossi|Maria|055111|" & vbLf & "Bianchi|Luca|055222|Prato", Sqlite("Database.mdb", "SELECT Cognome,Nome,Tel1,DomCitta FROM Anagrafica ORDER BY ID"))
         StringAssert.EndsWith("Postazione2/Database.mdb: 1 clienti aggiunti", Sqlite("Database.mdb", "SELECT Testo FROM Operazioni WHERE Testo LIKE 'Sincronizzato%'"))
+    End Sub
+
+    ' Exit, confirmed: the automatic backup copies the database into AutoBackup (once a month or a
+    ' day, as the options say) and the program closes without asking again. (No client pictures:
+    ' their export would ask for a folder.)
+    <Test>
+    Public Sub ExitSalvaUnaCopiaEChiude()
+        Dim copie As String = Path.Combine(Application.StartupPath, "AutoBackup")
+        If Directory.Exists(copie) Then Directory.Delete(copie, True)
+        If Directory.Exists(Path.Combine(Application.StartupPath, "Pics")) Then Directory.Delete(Path.Combine(Application.StartupPath, "Pics"), True)
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Accedi(messaggi)
+        Try
+            Premi(principale, "ExitToolStripMenuItem")
+            Attendi(Function() principale.IsDisposed)
+            Assert.AreEqual({"Uscire dal programma?"}, messaggi.ToArray())
+        Finally
+            Esci(principale)
+        End Try
+        Dim copia As String = Directory.GetFiles(copie, "Database_*.mdb").Single()
+        StringAssert.IsMatch("Database_" & Date.Today.Year & Date.Today.Month & "(" & Date.Today.Day & ")?\.mdb$", copia)
+        Assert.AreEqual("Mario", Sqlite(Path.Combine("AutoBackup", Path.GetFileName(copia)), "SELECT Nome FROM Utente"))
+    End Sub
+
+    ' The main window closed with its button: asked, the program saves a copy of the database into
+    ' AutoBackup and says where.
+    <Test>
+    Public Sub ChiusuraSalvaUnaCopiaSeRichiesto()
+        Dim copie As String = Path.Combine(Application.StartupPath, "AutoBackup")
+        If Directory.Exists(copie) Then Directory.Delete(copie, True)
+        If Directory.Exists(Path.Combine(Application.StartupPath, "Pics")) Then Directory.Delete(Path.Combine(Application.StartupPath, "Pics"), True)
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Accedi(messaggi)
+        Try
+            principale.Close()
+            Attendi(Function() principale.IsDisposed)
+        Finally
+            Esci(principale)
+        End Try
+        Dim copia As String = Directory.GetFiles(copie, "Database_*.mdb").Single()
+        Assert.AreEqual(2, messaggi.Count, String.Join(" / ", messaggi))
+        StringAssert.StartsWith("Dopo l'ultimo utilizzo del software non hai esportato il database.", messaggi(0))
+        StringAssert.Contains("Nome file: " & Path.GetFileName(copia), messaggi(1))
+        Assert.AreEqual("Mario", Sqlite(Path.Combine("AutoBackup", Path.GetFileName(copia)), "SELECT Nome FROM Utente"))
     End Sub
 
     ' azione run while a timer confirms (OK) the file and folder dialogs it opens, on what the test
