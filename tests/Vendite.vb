@@ -272,6 +272,36 @@ Public Class Vendite
         Assert.AreEqual("Affitto|600.0" & vbLf & "Montatura|200.0", Sqlite("Database.mdb", "SELECT Descrizione,Imponibile FROM PartitaDoppia ORDER BY DataReg,ID"))
     End Sub
 
+    ' Contabilità > Protocollo: a supplier's letter taken in and the reply sent out are numbered 1 and 2
+    ' of the year and listed in its register; a document with no subject is refused.
+    <Test>
+    Public Sub ProtocolloRegistraDueDocumentiNellAnno()
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Dim anno As Integer = Date.Today.Year
+        Try
+            Premi(principale, "ProtocolloToolStripMenuItem")
+            Dim form As Form = Modulo("Protocollo")
+            Attendi(Function() form.Visible)
+            Clic(form, "Button1") ' Registra, with no subject
+            For Each documento As String() In {New String() {"0", "Lenti Srl", "Ottica Prova", "Listino 2026"}, New String() {"1", "Ottica Prova", "Lenti Srl", "Ordine lenti"}}
+                CType(Casella(form, "ComboBox1"), ComboBox).SelectedIndex = CInt(documento(0))
+                Casella(form, "TextBox2").Text = documento(1)
+                Casella(form, "TextBox3").Text = documento(2)
+                Casella(form, "TextBox4").Text = documento(3)
+                Clic(form, "Button1") ' Registra
+            Next
+            Assert.AreEqual("3", Casella(form, "TextBox1").Text)
+            Dim registro As DataGridView = Casella(form, "DataGridView1")
+            Assert.AreEqual("1 Entrata Listino 2026|2 Uscita Ordine lenti", String.Join("|", registro.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells(0).Value & " " & r.Cells(2).Value & " " & r.Cells(5).Value)))
+            Assert.AreEqual({"Inserire l'oggetto del documento da protocollare.", "Documento protocollato con il N° 1/" & anno, "Documento protocollato con il N° 2/" & anno}, messaggi.ToArray())
+        Finally
+            Esci(principale)
+        End Try
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+        Assert.AreEqual("1|" & anno & "|Entrata|Lenti Srl|Ottica Prova|Listino 2026" & vbLf & "2|" & anno & "|Uscita|Ottica Prova|Lenti Srl|Ordine lenti", Sqlite("Database.mdb", "SELECT Numero,Anno,Tipologia,Mittente,Destinatario,Oggetto FROM Protocollo ORDER BY ID"))
+    End Sub
+
     ' The shop's header (the company data) that the documents ask for.
     Private Const DatiSocietari As String = "INSERT INTO DatiFatture (ID,Nome,Via,N,CAP,Citta,Stato,Piva,CF,Reg,Logo) VALUES (0,'Ottica Prova','Via Dante','3','20100','Milano','Italia','01234567890','01234567890','','');"
     Private Const DueClienti As String = "INSERT INTO Anagrafica (RagioneSociale,Cognome,Nome,CodiceFiscale) VALUES ('','Rossi','Mario','RSSMRA'),('','Verdi','Anna','VRDNNA');"
