@@ -615,7 +615,7 @@ Public Class Utenti
                 dump.WaitForExit()
                 Assert.AreEqual(0, dump.ExitCode)
             End Using
-            Magazzino.MySqlEsegui("DELETE FROM Anagrafica")
+            MySqlEsegui("DELETE FROM Anagrafica")
             Premi(principale, "ImportaToolStripMenuItem")
             Dim importa As Form = Modulo("ImportDB")
             Attendi(Function() importa.Visible)
