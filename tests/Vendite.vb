@@ -302,6 +302,103 @@ Public Class Vendite
         Assert.AreEqual("1|" & anno & "|Entrata|Lenti Srl|Ottica Prova|Listino 2026" & vbLf & "2|" & anno & "|Uscita|Ottica Prova|Lenti Srl|Ordine lenti", Sqlite("Database.mdb", "SELECT Numero,Anno,Tipologia,Mittente,Destinatario,Oggetto FROM Protocollo ORDER BY ID"))
     End Sub
 
+    ' Opzioni > Dati Societari: the shop's data typed and a logo chosen through the file dialog, then
+    ' SALVA writes them into the headers of invoices, quotes, orders and delivery notes; the logo
+    ' removed and saved again.
+    <Test>
+    Public Sub DatiFattSalvaDatiSocietariECaricaERimuoveIlLogo()
+        DatiSocietariELogo(False)
+    End Sub
+
+    <Test>
+    Public Sub zDatiFattSalvaDatiSocietariECaricaERimuoveIlLogo()
+        DatiSocietariELogo(True)
+    End Sub
+
+    Private Sub DatiSocietariELogo(ByVal remoto As Boolean)
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Dim immagine As String = Path.Combine(Application.StartupPath, "negozio.bmp")
+        Dim loghi As String = Path.Combine(Application.StartupPath, "LOGO")
+        If Directory.Exists(loghi) Then Directory.Delete(loghi, True)
+        Using logo As New Drawing.Bitmap(40, 20)
+            logo.Save(immagine, Drawing.Imaging.ImageFormat.Bmp)
+        End Using
+        Dim dialoghi As Integer = 0
+        Dim timer As New Timer With {.Interval = 100}
+        AddHandler timer.Tick, Sub()
+                                   For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                                       If f.Visible AndAlso f.Text = "Seleziona Logo" Then
+                                           dialoghi += 1
+                                           f.Controls.OfType(Of ComboBox).First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.Text = "").Text = immagine
+                                           f.Controls.OfType(Of Button).Single(Function(b) b.Text = "Open").PerformClick()
+                                       End If
+                                   Next
+                               End Sub
+        Try
+            If remoto Then PassaAMySql(principale) : messaggi.Clear()
+            Premi(principale, "ToolStripMenuItem27")
+            Dim form As Form = Modulo(If(remoto, "zDatiFatt", "DatiFatt"))
+            Attendi(Function() form.Visible)
+            For Each campo As String() In {New String() {"TextBox1", "Ottica Prova"}, New String() {"TextBox2", "Via Dante"}, New String() {"TextBox3", "3"}, New String() {"TextBox4", "20100"},
+                                           New String() {"TextBox5", "Milano"}, New String() {"TextBox6", "Italia"}, New String() {"TextBox7", "01234567890"}, New String() {"TextBox9", "01234567890"}}
+                Casella(form, campo(0)).Text = campo(1)
+            Next
+            timer.Start()
+            Clic(form, "Button2") ' Carica logo
+            Attendi(Function() CType(Casella(form, "PictureBox1"), PictureBox).Image IsNot Nothing)
+            timer.Stop()
+            Clic(form, "Button1") ' SALVA
+            StringAssert.Contains("LOGO", Leggi(remoto, "SELECT Logo FROM DatiDDT"))
+            Clic(form, "Button3") ' Rimuovi logo
+            Clic(form, "Button1")
+            Assert.AreEqual({"Dati salvati.", "Dati salvati."}, messaggi.ToArray())
+            Assert.AreEqual(1, dialoghi)
+        Finally
+            timer.Stop()
+            Esci(principale)
+        End Try
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+        Assert.AreEqual(1, Directory.GetFiles(loghi).Length, "the logo copied once")
+        For Each tabella As String In {"DatiFatture", "DatiPreventivi", "DatiOrdinazione", "DatiDDT"}
+            StringAssert.StartsWith("0|Ottica Prova|Via Dante|3|20100|Milano", Leggi(remoto, "SELECT ID,Nome,Via,N,CAP,Citta,Logo FROM " & tabella), tabella)
+            StringAssert.EndsWith("|", Leggi(remoto, "SELECT ID,Nome,Via,N,CAP,Citta,Logo FROM " & tabella), tabella)
+        Next
+    End Sub
+
+    ' Opzioni > Opzioni di Stampa: the PDF printer chosen in the print dialog is kept by the program,
+    ' and the cash book's print goes to it.
+    <Test>
+    Public Sub OpzioniDiStampaTieneLaStampanteScelta()
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Dim pdf As String() = {}
+        Dim timer As New Timer With {.Interval = 100}
+        AddHandler timer.Tick, Sub()
+                                   For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                                       If f.Visible AndAlso f.Text = "Print" Then
+                                           f.Controls.OfType(Of GroupBox).First().Controls.OfType(Of ComboBox).Single().SelectedItem = "PDF"
+                                           f.Controls.OfType(Of Button).Single(Function(b) b.Text = "OK").PerformClick()
+                                       End If
+                                   Next
+                               End Sub
+        timer.Start()
+        Try
+            Premi(principale, "OpsioniDiStampaToolStripMenuItem")
+            timer.Stop()
+            Assert.AreEqual("PDF", Casella(principale, "TextBox8").Text)
+            Premi(principale, "ToolStripMenuItem35")
+            Dim form As Form = Modulo("PrimaNota")
+            Attendi(Function() form.Visible)
+            pdf = StampaPdf(Sub() Clic(form, "Button7")) ' Stampa
+            Assert.AreEqual("PDF", CType(Casella(form, "PrintDocument1"), Printing.PrintDocument).PrinterSettings.PrinterName)
+        Finally
+            timer.Stop()
+            Esci(principale)
+        End Try
+        Assert.AreEqual(1, pdf.Length)
+    End Sub
+
     ' The shop's header (the company data) that the documents ask for.
     Private Const DatiSocietari As String = "INSERT INTO DatiFatture (ID,Nome,Via,N,CAP,Citta,Stato,Piva,CF,Reg,Logo) VALUES (0,'Ottica Prova','Via Dante','3','20100','Milano','Italia','01234567890','01234567890','','');"
     Private Const DueClienti As String = "INSERT INTO Anagrafica (RagioneSociale,Cognome,Nome,CodiceFiscale) VALUES ('','Rossi','Mario','RSSMRA'),('','Verdi','Anna','VRDNNA');"
@@ -321,14 +418,7 @@ Public Class Vendite
 
     ' Statements run on the Access file (sqlite3) or, remoto, on MariaDB.
     Private Shared Sub Scrivi(ByVal remoto As Boolean, ByVal sql As String)
-        If Not remoto Then
-            Sqlite("Database.mdb", sql)
-            Exit Sub
-        End If
-        Using cn As New MySqlConnection(Server)
-            cn.Open()
-            Call New MySqlCommand(sql, cn).ExecuteNonQuery()
-        End Using
+        If remoto Then MySqlEsegui(sql) Else Sqlite("Database.mdb", sql)
     End Sub
 
     ' A query's rows as sqlite3 prints them (columns joined by |, rows by a line feed), on the Access

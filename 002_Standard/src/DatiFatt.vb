@@ -341,11 +341,11 @@ errHandler:
                 If Not System.IO.File.Exists(Application.StartupPath & "\LOGO\Logo_" & Nome) Then
                     ' LOGO points at the copy, not the original file. It reaches the database only
                     ' when SALVA is pressed.
-                    LOGO = Application.StartupPath & "\LOGO\Logo_" & Nome
+                    LOGO = IO.Path.Combine(Application.StartupPath, "LOGO", "Logo_" & Nome)
                     System.IO.File.Copy(Percorso, LOGO)
                 Else
                     System.IO.File.Delete(Application.StartupPath & "\LOGO\Logo_" & Nome)
-                    LOGO = Application.StartupPath & "\LOGO\Logo_" & Nome
+                    LOGO = IO.Path.Combine(Application.StartupPath, "LOGO", "Logo_" & Nome)
                     System.IO.File.Copy(Percorso, LOGO)
                 End If
             End If

@@ -967,8 +967,9 @@ L0:
             NumPagParziale = 1
             NumeroRighe = DataGridView1.Rows.Count
             ' This must use the same formula and rows per page as Button7_Click, or the next
-            ' preview will paginate differently.
+            ' preview will paginate differently; an empty list is one page, as there.
             NumPagine = Int(1 + ((DataGridView1.Rows.Count / maxnumerorighineltabdatifatture) - 0.01))
+            If DataGridView1.Rows.Count = 0 Then NumPagine = 1
             RIGHEfatte = 0
         Else
             ' Asks the print engine for another PrintPage call.

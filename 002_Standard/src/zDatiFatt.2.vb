@@ -11,7 +11,6 @@ Partial Public Class zDatiFatt
 
     Public Sub New()
         InitializeComponent()
-        AddHandler Button2.Click, AddressOf Button2_Click
     End Sub
 
 

@@ -369,12 +369,12 @@ Fineokgo:
             If IO.File.Exists(NomeFileSenzaPercorso) Then
                 System.IO.Directory.CreateDirectory(Application.StartupPath & "\LOGO")
                 If Not IO.File.Exists(Application.StartupPath & "\LOGO\Logo" & stringadate & ".bmp") Then
-                    LOGO = Application.StartupPath & "\LOGO\Logo" & stringadate & ".bmp"
+                    LOGO = IO.Path.Combine(Application.StartupPath, "LOGO", "Logo" & stringadate & ".bmp")
                     System.IO.File.Copy(NomeFileSenzaPercorso, LOGO)
                 Else
                     ' A second logo chosen on the same day gets a suffix of unpadded hour, minute,
                     ' second and millisecond, e.g. 14:05:09.042 gives "(145942)".
-                    LOGO = Application.StartupPath & "\LOGO\Logo" & stringadate & "(" & System.DateTime.Now.Hour.ToString & System.DateTime.Now.Minute.ToString & System.DateTime.Now.Second.ToString & System.DateTime.Now.Millisecond.ToString & ")" & ".bmp"
+                    LOGO = IO.Path.Combine(Application.StartupPath, "LOGO", "Logo" & stringadate & "(" & System.DateTime.Now.Hour.ToString & System.DateTime.Now.Minute.ToString & System.DateTime.Now.Second.ToString & System.DateTime.Now.Millisecond.ToString & ")" & ".bmp")
                     System.IO.File.Copy(NomeFileSenzaPercorso, LOGO)
                 End If
             End If

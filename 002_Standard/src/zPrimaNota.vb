@@ -650,6 +650,7 @@ stampadati:
             ' document, such as printing from the preview, starts again from page 1.
             NumeroRighe = DataGridView1.Rows.Count
             NumPagine = Int(1 + (DataGridView1.Rows.Count / 31 - 0.01))
+            If DataGridView1.Rows.Count = 0 Then NumPagine = 1
             RIGHEfatte = 0
         Else
             e.HasMorePages = True
