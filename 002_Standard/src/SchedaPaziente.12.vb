@@ -224,6 +224,18 @@ Partial Public Class SchedaPaziente
     Private Sub ComboBox16_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox16.SelectedIndexChanged
     End Sub
 
+    ''' <summary>
+    ''' A click on an hour of a curve chooses that hour in the eye's hour picker (the column index is
+    ''' the hour), so + and - act on it.
+    ''' </summary>
+    Private Sub DataGridViewCurva_tonometrica_OD_CellClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridViewCurva_tonometrica_OD.CellClick
+        If e.ColumnIndex >= 0 Then ComboBox15.SelectedIndex = e.ColumnIndex
+    End Sub
+
+    Private Sub DataGridViewCurva_tonometrica_OS_CellClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridViewCurva_tonometrica_OS.CellClick
+        If e.ColumnIndex >= 0 Then ComboBox16.SelectedIndex = e.ColumnIndex
+    End Sub
+
     Private Sub Button33_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button33.Click
         AggiungiOraCT_OD(ComboBoxCurvaTonometricaID.Text)
         ' The database flag is written first, and the grid is then updated with the same flag.

@@ -259,135 +259,135 @@ Partial Public Class SchedaPaziente
 
     End Sub
 
-    Private Sub TextBoxAnnesi_OS_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub TextBoxAnnesi_OS_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBoxAnnesi_OS.MouseDown
         MostraMenuCampo(sender, e, MenuAnnesi)
     End Sub
 
-    Private Sub TextBoxCongiuntiva_OD_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub TextBoxCongiuntiva_OD_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBoxCongiuntiva_OD.MouseDown
         MostraMenuCampo(sender, e, MenuCongiuntiva)
     End Sub
 
-    Private Sub TextBoxCongiuntiva_OS_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub TextBoxCongiuntiva_OS_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBoxCongiuntiva_OS.MouseDown
         MostraMenuCampo(sender, e, MenuCongiuntiva)
     End Sub
 
-    Private Sub TextBoxCornea_OD_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub TextBoxCornea_OD_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBoxCornea_OD.MouseDown
         MostraMenuCampo(sender, e, MenuCornea)
     End Sub
 
-    Private Sub TextBoxCornea_OS_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub TextBoxCornea_OS_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBoxCornea_OS.MouseDown
         MostraMenuCampo(sender, e, MenuCornea)
     End Sub
 
-    Private Sub TextBoxCamera_anteriore_OD_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub TextBoxCamera_anteriore_OD_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBoxCamera_anteriore_OD.MouseDown
         MostraMenuCampo(sender, e, MenuCameraAnteriore)
     End Sub
 
-    Private Sub TextBoxCamera_anteriore_OS_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub TextBoxCamera_anteriore_OS_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBoxCamera_anteriore_OS.MouseDown
         MostraMenuCampo(sender, e, MenuCameraAnteriore)
     End Sub
 
-    Private Sub TextBoxIride_OD_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub TextBoxIride_OD_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBoxIride_OD.MouseDown
         MostraMenuCampo(sender, e, MenuIride)
     End Sub
 
-    Private Sub TextBoxIride_OS_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub TextBoxIride_OS_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBoxIride_OS.MouseDown
         MostraMenuCampo(sender, e, MenuIride)
     End Sub
 
-    Private Sub TextBoxPupilla_OD_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub TextBoxPupilla_OD_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBoxPupilla_OD.MouseDown
         MostraMenuCampo(sender, e, MenuPupilla)
     End Sub
 
-    Private Sub TextBoxPupilla_OS_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub TextBoxPupilla_OS_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBoxPupilla_OS.MouseDown
         MostraMenuCampo(sender, e, MenuPupilla)
     End Sub
 
-    Private Sub TextBoxCristallino_OD_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub TextBoxCristallino_OD_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBoxCristallino_OD.MouseDown
         MostraMenuCampo(sender, e, MenuCristallino)
     End Sub
 
-    Private Sub TextBoxCristallino_OS_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub TextBoxCristallino_OS_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBoxCristallino_OS.MouseDown
         MostraMenuCampo(sender, e, MenuCristallino)
     End Sub
 
-    Private Sub TextBoxFundus_OD_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub TextBoxFundus_OD_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBoxFundus_OD.MouseDown
         MostraMenuCampo(sender, e, MenuFundus)
     End Sub
 
-    Private Sub TextBoxFundus_OS_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub TextBoxFundus_OS_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBoxFundus_OS.MouseDown
         MostraMenuCampo(sender, e, MenuFundus)
     End Sub
 
-    Private Sub TextBoxGonioscopia_OD_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub TextBoxGonioscopia_OD_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBoxGonioscopia_OD.MouseDown
         MostraMenuCampo(sender, e, MenuGonioscopia)
     End Sub
 
-    Private Sub TextBoxGonioscopia_OS_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub TextBoxGonioscopia_OS_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBoxGonioscopia_OS.MouseDown
         MostraMenuCampo(sender, e, MenuGonioscopia)
     End Sub
 
-    Private Sub TextBoxTestHessLancaster_OD_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub TextBoxTestHessLancaster_OD_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBoxTestHessLancaster_OD.MouseDown
         MostraMenuCampo(sender, e, MenuTestHessLancaster)
     End Sub
 
-    Private Sub TextBoxTestHessLancaster_OS_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub TextBoxTestHessLancaster_OS_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBoxTestHessLancaster_OS.MouseDown
         MostraMenuCampo(sender, e, MenuTestHessLancaster)
     End Sub
 
-    Private Sub TextBoxOCT_OD_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub TextBoxOCT_OD_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBoxOCT_OD.MouseDown
         MostraMenuCampo(sender, e, MenuOCT)
     End Sub
 
-    Private Sub TextBoxOCT_OS_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub TextBoxOCT_OS_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBoxOCT_OS.MouseDown
         MostraMenuCampo(sender, e, MenuOCT)
     End Sub
 
-    Private Sub TextBoxCampo_Visivo_OD_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub TextBoxCampo_Visivo_OD_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBoxCampoVisivo_OD.MouseDown
         MostraMenuCampo(sender, e, MenuCampoVisivo)
     End Sub
 
-    Private Sub TextBoxCampo_Visivo_OS_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub TextBoxCampo_Visivo_OS_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBoxCampoVisivo_OS.MouseDown
         MostraMenuCampo(sender, e, MenuCampoVisivo)
     End Sub
 
-    Private Sub TextBoxTopografia_OD_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub TextBoxTopografia_OD_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBoxTopografia_OD.MouseDown
         MostraMenuCampo(sender, e, MenuTopografia)
     End Sub
 
-    Private Sub TextBoxTopografia_OS_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub TextBoxTopografia_OS_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBoxTopografia_OS.MouseDown
         MostraMenuCampo(sender, e, MenuTopografia)
     End Sub
 
-    Private Sub TextBoxCover_Test_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub TextBoxCover_Test_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBoxCoverTest.MouseDown
         MostraMenuCampo(sender, e, MenuCoverTest)
     End Sub
 
-    Private Sub TextBoxCover_Test2_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub TextBoxCover_Test2_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBoxCoverTest2.MouseDown
         MostraMenuCampo(sender, e, MenuCoverTest)
     End Sub
 
-    Private Sub TextBoxMotilitàOculoEstrinseca_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub TextBoxMotilitàOculoEstrinseca_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBoxMotilitàOculoEstrinseca.MouseDown
         MostraMenuCampo(sender, e, MenuMotilitàOculoEstrinseca)
     End Sub
 
-    Private Sub TextBoxPuntoProssimoConvergenza_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub TextBoxPuntoProssimoConvergenza_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBoxPuntoProssimoConvergenza.MouseDown
         MostraMenuCampo(sender, e, MenuPuntoProssimoConvergenza)
     End Sub
 
-    Private Sub TextBoxLang_II_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub TextBoxLang_II_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBoxLangII.MouseDown
         MostraMenuCampo(sender, e, MenuLangII)
     End Sub
 
-    Private Sub TextBoxTest_Ishihara_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub TextBoxTest_Ishihara_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBoxTestIshihara.MouseDown
         MostraMenuCampo(sender, e, MenuTestIshihara)
     End Sub
 
-    Private Sub TextBoxConclusioni_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub TextBoxConclusioni_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBoxConclusioni.MouseDown
         MostraMenuCampo(sender, e, MenuConclusioni)
     End Sub
 
-    Private Sub TextBoxPrescrizione_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub TextBoxPrescrizione_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBoxPrescrizione.MouseDown
         MostraMenuCampo(sender, e, MenuPrescrizioni)
     End Sub
 
@@ -407,7 +407,7 @@ Partial Public Class SchedaPaziente
         End Select
     End Sub
 
-    Private Sub TextBoxAnnesi_OD_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBoxAnnesi_OD.TextChanged
+    Private Sub TextBoxAnnesi_OD_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBoxAnnesi_OD.TextChanged, TextBoxAnnesi_OS.TextChanged, TextBoxCongiuntiva_OD.TextChanged
 
     End Sub
 

@@ -491,6 +491,25 @@ Partial Public Class SchedaPaziente
         Dim objAdapterPat As OleDbDataAdapter = cmd.ExecuteScalar
         If objConnection.State = ConnectionState.Open Then objConnection.Close()
     End Sub
+
+    ''' <summary>
+    ''' A click on the attachment switches it between its two views, Auto and Stretch.
+    ''' </summary>
+    Private Sub PictureBoxAllegato_Click(sender As Object, e As EventArgs) Handles PictureBoxAllegato.Click
+        If RadioButton3.Checked Then RadioButton4.Checked = True Else RadioButton3.Checked = True
+    End Sub
+
+    ''' <summary>
+    ''' A double click opens the attachment at its own size in the system's picture viewer, from a
+    ''' copy in imgtemp.jpg. With no attachment loaded nothing opens.
+    ''' </summary>
+    Private Sub PictureBoxAllegato_DoubleClick(sender As Object, e As EventArgs) Handles PictureBoxAllegato.DoubleClick
+        Try
+            PictureBoxAllegato.Image.Save(Application.StartupPath & "\imgtemp.jpg")
+            Process.Start(Application.StartupPath & "\imgtemp.jpg")
+        Catch ex As Exception
+        End Try
+    End Sub
 #End Region
 
     Private Sub Button101_Click(sender As Object, e As EventArgs) Handles Button101.Click
@@ -617,6 +636,31 @@ Partial Public Class SchedaPaziente
 
 
 
+    ''' <summary>
+    ''' Applies the pathology IDPatologia to the card: each field the pathology is associated with
+    ''' (its Campo_..._CK flag "S") takes the pathology's text for it (Testo_...). The flags sit on
+    ''' the odd ordinals 1 to 65 of OC_Patologie, each followed by its text, and the near cover
+    ''' test's on 68, as CaricaDati reads them. ID "0" (no pathologies) applies nothing.
+    ''' </summary>
     Private Sub Applica(ByVal IDPatologia As String)
+        If Val(IDPatologia) = 0 Then Exit Sub
+        Dim Campi() As TextBox = {TextBoxAnnesi_OD, TextBoxCongiuntiva_OD, TextBoxCornea_OD, TextBoxCamera_anteriore_OD, TextBoxIride_OD, TextBoxPupilla_OD, TextBoxCristallino_OD, TextBoxFundus_OD,
+                                  TextBoxGonioscopia_OD, TextBoxTestHessLancaster_OD, TextBoxOCT_OD, TextBoxCampoVisivo_OD, TextBoxTopografia_OD,
+                                  TextBoxAnnesi_OS, TextBoxCongiuntiva_OS, TextBoxCornea_OS, TextBoxCamera_anteriore_OS, TextBoxIride_OS, TextBoxPupilla_OS, TextBoxCristallino_OS, TextBoxFundus_OS,
+                                  TextBoxGonioscopia_OS, TextBoxTestHessLancaster_OS, TextBoxOCT_OS, TextBoxCampoVisivo_OS, TextBoxTopografia_OS,
+                                  TextBoxCoverTest, TextBoxMotilitàOculoEstrinseca, TextBoxPuntoProssimoConvergenza, TextBoxLangII, TextBoxTestIshihara, TextBoxConclusioni, TextBoxPrescrizione}
+
+        If objConnection.State = ConnectionState.Closed Then objConnection.Open()
+        Dim cmd As New OleDbCommand("SELECT * FROM OC_Patologie WHERE ID=?", objConnection)
+        cmd.Parameters.AddWithValue("?", CInt(IDPatologia))
+        Dim Rs As OleDbDataReader = cmd.ExecuteReader()
+        If Rs.Read() Then
+            For n As Integer = 0 To Campi.Length - 1
+                If Rs(1 + 2 * n).ToString = "S" Then Campi(n).Text = Rs(2 + 2 * n).ToString
+            Next
+            If Rs(68).ToString = "S" Then TextBoxCoverTest2.Text = Rs(69).ToString
+        End If
+        Rs.Close()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
     End Sub
 End Class

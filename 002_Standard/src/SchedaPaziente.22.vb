@@ -106,6 +106,19 @@ Partial Public Class SchedaPaziente
         End If
     End Sub
 
+    ''' <summary>
+    ''' The same for the menus of the objective exam and of the other exams: the clicked text goes
+    ''' into the eye's box of the menu that has focus, or into TextBoxPatologie.
+    ''' </summary>
+    Private Sub MenuEsamiClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles MenuAnnesi.ItemClicked, MenuCongiuntiva.ItemClicked, MenuCornea.ItemClicked, MenuCameraAnteriore.ItemClicked, MenuIride.ItemClicked, MenuPupilla.ItemClicked, MenuCristallino.ItemClicked, MenuFundus.ItemClicked, MenuGonioscopia.ItemClicked, MenuTestHessLancaster.ItemClicked
+        For Each Casella As TextBox In New TextBox() {TextBoxAnnesi_OD, TextBoxAnnesi_OS, TextBoxCongiuntiva_OD, TextBoxCongiuntiva_OS, TextBoxCornea_OD, TextBoxCornea_OS, TextBoxCamera_anteriore_OD, TextBoxCamera_anteriore_OS, TextBoxIride_OD, TextBoxIride_OS,
+                                                       TextBoxPupilla_OD, TextBoxPupilla_OS, TextBoxCristallino_OD, TextBoxCristallino_OS, TextBoxFundus_OD, TextBoxFundus_OS, TextBoxGonioscopia_OD, TextBoxGonioscopia_OS, TextBoxTestHessLancaster_OD, TextBoxTestHessLancaster_OS, TextBoxPatologie}
+            If Casella.Focused Then
+                Casella.Text = e.ClickedItem.Text
+            End If
+        Next
+    End Sub
+
     Private Sub MenuPrescrizioniClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles MenuPrescrizioni.ItemClicked
         If TextBoxPrescrizione.Focused Then
             TextBoxPrescrizione.Text = e.ClickedItem.Text
