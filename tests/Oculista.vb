@@ -108,6 +108,64 @@ Public Class Oculista
         Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
     End Sub
 
+    ' The patient's card, opened from Anagrafica Pazienti (the Oculista menu shown as above): the
+    ' patient saved, two refractions saved, a drug put in the formulary (Prontuario.mdb) and
+    ' prescribed with its dosage, the visit printed (StampaVisiteOculista).
+    <Test>
+    Public Sub SchedaPazienteRefrazioniFarmacoEStampaVisita()
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Accedi(messaggi)
+        Dim pdf As String()
+        Try
+            Sqlite("Database.mdb", "INSERT INTO Anagrafica (RagioneSociale,Cognome,Nome,DataNascita) VALUES ('','Rossi','Maria','1970-05-01 00:00:00')")
+            Sqlite("Database.mdb", "UPDATE TORVALIOOpzioni SET Stato1='Entrambe' WHERE Descrizione='MenuOculista'")
+            principale = Riavvia(principale)
+            messaggi.Clear()
+            Programma.Premi(principale, "AnagraficaToolStripMenuItem")
+            Dim registro As Form = Modulo("AnagraficaOculista")
+            Attendi(Function() registro.Visible)
+            Dim griglia As DataGridView = Casella(registro, "DataGridView1")
+            griglia.CurrentCell = griglia.Item(2, 0)
+            registro.GetType().GetMethod("DataGridView1_CellDoubleClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(registro, New Object() {griglia, New DataGridViewCellEventArgs(2, 0)})
+            Dim scheda As Form = Modulo("SchedaPaziente")
+            Attendi(Function() scheda.Visible)
+            Scrivi(scheda, "TextBox3", "Firenze", "TextBox6", "333123")
+            Premi(scheda, "Button2")
+            ' Two refractions, each a new screen (Nuova) saved (Salva Nuova).
+            For Each sfera As String In {"-1.25", "-1.50"}
+                Premi(scheda, "Button3")
+                Scrivi(scheda, "TextBoxRef_Sfera_CorrettoPL_OD", sfera)
+                Premi(scheda, "Button4")
+            Next
+            ' A drug put in the formulary, chosen and prescribed: 2 drops 3 times a day for 7 days.
+            Scrivi(scheda, "TextBoxProntuario", "Collirio Alfa")
+            Premi(scheda, "Button100")
+            Dim prontuario As ComboBox = Casella(scheda, "ComboBoxProntuario")
+            prontuario.SelectedItem = "Collirio Alfa"
+            CType(Casella(scheda, "CheckBoxOcchioPrescrizione"), CheckBox).Checked = True
+            CType(Casella(scheda, "NumericUpDownGocce"), NumericUpDown).Value = 2
+            CType(Casella(scheda, "NumericUpDownVolte"), NumericUpDown).Value = 3
+            CType(Casella(scheda, "NumericUpDownGiorni"), NumericUpDown).Value = 7
+            Premi(scheda, "Button91")
+            Premi(scheda, "Button73")
+            Premi(scheda, "Button101")
+            Dim stampa As Form = Modulo("StampaVisiteOculista")
+            Attendi(Function() stampa.Visible)
+            CType(Casella(stampa, "CheckBox1"), CheckBox).Checked = True
+            pdf = StampaPdf(Sub() Premi(stampa, "Button1"))
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual(1, pdf.Length)
+        Assert.AreEqual("Rossi|Maria|Firenze|333123", Sqlite("Database.mdb", "SELECT Cognome,Nome,DomCitta,Cell1 FROM Anagrafica"))
+        Assert.AreEqual("-1.25" & vbLf & "-1.50", Sqlite("Database.mdb", "SELECT Ref_Sfera_L_OD FROM OC_Refrazione ORDER BY ID"))
+        Assert.AreEqual("Collirio Alfa", Sqlite("Prontuario.mdb", "SELECT Farmaco FROM Farmaci"))
+        StringAssert.Contains("R: Collirio Alfa" & vbCrLf & "S: 2 gocce 3 volte al dì per 7 giorni.", Sqlite("Database.mdb", "SELECT Prescrizione_farmaci FROM OC_Prescrizione WHERE IDRefrazione=0"))
+        Assert.AreEqual({"I dati del Paziente sono stati modificati.", "Scheda Refrazione pronta.", "Refrazione Salvata.", "Scheda Refrazione pronta.", "Refrazione Salvata.", "Farmaco inserito.", "Prescrizione Salvata."},
+                        messaggi.Where(Function(m) Not m.Contains("?")).ToArray())
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+    End Sub
+
     ' The program closed and started again as its user does (the one active user is logged in by
     ' itself), its message boxes answered as Accedi answers them: a question Yes.
     Private Shared Function Riavvia(ByVal principale As Form) As Form
@@ -192,9 +250,15 @@ Public Class Oculista
         Next
     End Sub
 
-    ' A button of the form pressed, as its user presses it.
+    ' A button of the form pressed, as its user presses it: the tab pages that hold it chosen first.
     Private Shared Sub Premi(ByVal form As Form, ByVal pulsante As String)
-        CType(Casella(form, pulsante), Button).PerformClick()
+        Dim pulsanteForm As Button = Casella(form, pulsante)
+        Dim c As Control = pulsanteForm
+        Do While c IsNot Nothing
+            If TypeOf c Is TabPage Then CType(c.Parent, TabControl).SelectedTab = c
+            c = c.Parent
+        Loop
+        pulsanteForm.PerformClick()
     End Sub
 
 End Class
