@@ -109,7 +109,7 @@ Public Class Oculista
     End Sub
 
     ' The patient's card, opened from Anagrafica Pazienti (the Oculista menu shown as above): the
-    ' patient saved, two refractions saved, a drug put in the formulary (Prontuario.mdb) and
+    ' patient saved, two refractions saved and the second deleted with its prescription, a drug put in the formulary (Prontuario.mdb) and
     ' prescribed with its dosage, the visit printed (StampaVisiteOculista).
     <Test>
     Public Sub SchedaPazienteRefrazioniFarmacoEStampaVisita()
@@ -137,6 +137,10 @@ Public Class Oculista
                 Scrivi(scheda, "TextBoxRef_Sfera_CorrettoPL_OD", sfera)
                 Premi(scheda, "Button4")
             Next
+            ' The refraction shown (the second) deleted, then the newest prescription (the one saved with it).
+            Premi(scheda, "Button35")
+            CType(Casella(scheda, "ComboBoxConclusioni"), ComboBox).SelectedIndex = 0
+            Premi(scheda, "Button70")
             ' A drug put in the formulary, chosen and prescribed: 2 drops 3 times a day for 7 days.
             Scrivi(scheda, "TextBoxProntuario", "Collirio Alfa")
             Premi(scheda, "Button100")
@@ -158,10 +162,11 @@ Public Class Oculista
         End Try
         Assert.AreEqual(1, pdf.Length)
         Assert.AreEqual("Rossi|Maria|Firenze|333123", Sqlite("Database.mdb", "SELECT Cognome,Nome,DomCitta,Cell1 FROM Anagrafica"))
-        Assert.AreEqual("-1.25" & vbLf & "-1.50", Sqlite("Database.mdb", "SELECT Ref_Sfera_L_OD FROM OC_Refrazione ORDER BY ID"))
+        Assert.AreEqual("-1.25", Sqlite("Database.mdb", "SELECT Ref_Sfera_L_OD FROM OC_Refrazione"))
+        Assert.AreEqual("1|1" & vbLf & "3|0", Sqlite("Database.mdb", "SELECT ID,IDRefrazione FROM OC_Prescrizione ORDER BY ID"))
         Assert.AreEqual("Collirio Alfa", Sqlite("Prontuario.mdb", "SELECT Farmaco FROM Farmaci"))
         StringAssert.Contains("R: Collirio Alfa" & vbCrLf & "S: 2 gocce 3 volte al dì per 7 giorni.", Sqlite("Database.mdb", "SELECT Prescrizione_farmaci FROM OC_Prescrizione WHERE IDRefrazione=0"))
-        Assert.AreEqual({"I dati del Paziente sono stati modificati.", "Scheda Refrazione pronta.", "Refrazione Salvata.", "Scheda Refrazione pronta.", "Refrazione Salvata.", "Farmaco inserito.", "Prescrizione Salvata."},
+        Assert.AreEqual({"I dati del Paziente sono stati modificati.", "Scheda Refrazione pronta.", "Refrazione Salvata.", "Scheda Refrazione pronta.", "Refrazione Salvata.", "Refrazione Eliminata.", "Prescrizione Eliminata.", "Farmaco inserito.", "Prescrizione Salvata."},
                         messaggi.Where(Function(m) Not m.Contains("?")).ToArray())
         Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
     End Sub

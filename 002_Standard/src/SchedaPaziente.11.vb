@@ -70,6 +70,8 @@ Partial Public Class SchedaPaziente
 
         ' Answering No exits before anything is deleted or logged.
         If MsgBox("Eliminare definitivamente la Refrazione?", vbYesNo) = vbNo Then Exit Sub
+        ' NuovaRefrazione below sets the ID box to "0", so the refraction's ID is kept here.
+        Dim IDRefrazione As String = ComboBoxRefrazioneID.Text
 
         EliminaPrescrizione()
 
@@ -86,7 +88,7 @@ Partial Public Class SchedaPaziente
         If MsgBox("Eliminare definitivamente l'Esame Obiettivo associato alla Refrazione?", vbYesNo) = vbNo Then Exit Sub
 
         SaveOperazioni("Eliminato Esame Obiettivo associato alla Refrazione.")
-        EliminaEsameObiettivoAssociato(ComboBoxRefrazioneID.Text)
+        EliminaEsameObiettivoAssociato(IDRefrazione)
 
     End Sub
     Private Sub EliminaPrescrizione()
@@ -111,11 +113,11 @@ Partial Public Class SchedaPaziente
 
         ' The link is reset to '0', the same value that CaricaDatiEsameObiettivo reads as "no
         ' linked refraction".
-        sSQL = "UPDATE OC_Prescrizione SET IDRefraziona='0' WHERE IDRefraziona=" & CLng(ComboBoxRefrazioneID.Text)
+        sSQL = "UPDATE OC_Prescrizione SET IDRefrazione='0' WHERE IDRefrazione=" & CLng(ComboBoxRefrazioneID.Text)
         objCommand1 = New OleDbCommand(sSQL, objConnection)
         objReader1 = objCommand1.ExecuteScalar
 
-        sSQL = "UPDATE OC_EsameObiettivo SET IDRefraziona='0' WHERE IDRefraziona=" & CLng(ComboBoxRefrazioneID.Text)
+        sSQL = "UPDATE OC_Esame_Obiettivo SET IDRefrazione='0' WHERE IDRefrazione=" & CLng(ComboBoxRefrazioneID.Text)
         objCommand2 = New OleDbCommand(sSQL, objConnection)
         objReader2 = objCommand2.ExecuteScalar
 

@@ -290,10 +290,23 @@ Partial Public Class SchedaPaziente
         If objConnection.State = ConnectionState.Open Then objConnection.Close()
     End Sub
 
+    ''' <summary>
+    ''' Deletes the prescription whose ID is in ComboBoxConclusioniID.
+    ''' </summary>
+    Private Sub EliminaConclusioni()
+        If objConnection.State = ConnectionState.Closed Then objConnection.Open()
+
+        Dim cmdSource As OleDbCommand = New OleDbCommand("DELETE * FROM OC_Prescrizione WHERE ID=?", objConnection)
+        cmdSource.Parameters.AddWithValue("@ID", Val(ComboBoxConclusioniID.Text))
+        Dim adap As OleDbDataAdapter = cmdSource.ExecuteScalar()
+
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
+    End Sub
+
     Private Sub Button70_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button70.Click
         If MsgBox("Eliminare definitivamente la Prescrizione?", MsgBoxStyle.YesNo) = MsgBoxResult.No Then Exit Sub
 
-        EliminaPrescrizione()
+        EliminaConclusioni()
         SaveOperazioni(TextBox1.Text & " " & TextBox2.Text & " - Prescrizione Eliminata.")
         MsgBox("Prescrizione Eliminata.", MsgBoxStyle.Information)
         ' The panel is cleared first so it does not keep showing the deleted record, and then the
