@@ -118,17 +118,8 @@ Public Class Oculista
         Dim pdf As String()
         Try
             Sqlite("Database.mdb", "INSERT INTO Anagrafica (RagioneSociale,Cognome,Nome,DataNascita) VALUES ('','Rossi','Maria','1970-05-01 00:00:00')")
-            Sqlite("Database.mdb", "UPDATE TORVALIOOpzioni SET Stato1='Entrambe' WHERE Descrizione='MenuOculista'")
-            principale = Riavvia(principale)
+            Dim scheda As Form = ApriScheda(principale)
             messaggi.Clear()
-            Programma.Premi(principale, "AnagraficaToolStripMenuItem")
-            Dim registro As Form = Modulo("AnagraficaOculista")
-            Attendi(Function() registro.Visible)
-            Dim griglia As DataGridView = Casella(registro, "DataGridView1")
-            griglia.CurrentCell = griglia.Item(2, 0)
-            registro.GetType().GetMethod("DataGridView1_CellDoubleClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(registro, New Object() {griglia, New DataGridViewCellEventArgs(2, 0)})
-            Dim scheda As Form = Modulo("SchedaPaziente")
-            Attendi(Function() scheda.Visible)
             Scrivi(scheda, "TextBox3", "Firenze", "TextBox6", "333123")
             Premi(scheda, "Button2")
             ' Two refractions, each a new screen (Nuova) saved (Salva Nuova).
@@ -170,6 +161,60 @@ Public Class Oculista
                         messaggi.Where(Function(m) Not m.Contains("?")).ToArray())
         Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
     End Sub
+
+    ' The card's attachments: a picture chosen from a file, stored in the database with its
+    ' description, shown again from the list and saved to a file in a folder chosen.
+    <Test>
+    Public Sub SchedaPazienteAllegatoInseritoMostratoESalvato()
+        Dim cartella As String = Path.Combine(Application.StartupPath, "Allegati")
+        If Directory.Exists(cartella) Then Directory.Delete(cartella, True)
+        Directory.CreateDirectory(cartella)
+        Dim immagine As String = Path.Combine(cartella, "fondo.png")
+        Using b As New Drawing.Bitmap(40, 30)
+            b.SetPixel(1, 1, Drawing.Color.Red)
+            b.Save(immagine, Drawing.Imaging.ImageFormat.Png)
+        End Using
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Accedi(messaggi)
+        Try
+            Sqlite("Database.mdb", "INSERT INTO Anagrafica (RagioneSociale,Cognome,Nome,DataNascita) VALUES ('','Rossi','Maria','1970-05-01 00:00:00')")
+            Dim scheda As Form = ApriScheda(principale)
+            messaggi.Clear()
+            ConDialoghi(Sub() Premi(scheda, "Button74"), immagine)
+            Attendi(Function() CType(Casella(scheda, "PictureBoxINSAllegato"), PictureBox).Image IsNot Nothing)
+            Scrivi(scheda, "TextBoxINSDescrizioneAllegato", "Fondo oculare")
+            Premi(scheda, "Button75")
+            Dim griglia As DataGridView = Casella(scheda, "DataGridViewAllegati")
+            griglia.CurrentCell = griglia.Item(1, 0)
+            scheda.GetType().GetMethod("DataGridViewAllegati_CellDoubleClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(scheda, New Object() {griglia, New DataGridViewCellEventArgs(1, 0)})
+            Assert.AreEqual("Fondo oculare", Casella(scheda, "TextBoxAllegato").Text)
+            CType(Casella(scheda, "FolderBrowserDialog1"), FolderBrowserDialog).SelectedPath = cartella
+            ConDialoghi(Sub() Premi(scheda, "Button120"))
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual("Fondo oculare|" & New FileInfo(immagine).Length, Sqlite("Database.mdb", "SELECT Descrizione,length(Allegato) FROM OC_Allegati WHERE IDCliente=(SELECT ID FROM Anagrafica)"))
+        Using salvata As New Drawing.Bitmap(Path.Combine(cartella, "Fondo oculare.jpg"))
+            Assert.AreEqual(40, salvata.Width)
+        End Using
+        Assert.AreEqual({"Allegato inserito.", "File Fondo oculare.jpg salvato."}, messaggi.Where(Function(m) Not m.Contains("?")).ToArray())
+    End Sub
+
+    ' The Oculista menu shown at the next start (option MenuOculista "Entrambe"), Anagrafica
+    ' Pazienti opened from it and the first patient's card opened by a double click.
+    Private Shared Function ApriScheda(ByRef principale As Form) As Form
+        Sqlite("Database.mdb", "UPDATE TORVALIOOpzioni SET Stato1='Entrambe' WHERE Descrizione='MenuOculista'")
+        principale = Riavvia(principale)
+        Programma.Premi(principale, "AnagraficaToolStripMenuItem")
+        Dim registro As Form = Modulo("AnagraficaOculista")
+        Attendi(Function() registro.Visible)
+        Dim griglia As DataGridView = Casella(registro, "DataGridView1")
+        griglia.CurrentCell = griglia.Item(2, 0)
+        registro.GetType().GetMethod("DataGridView1_CellDoubleClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(registro, New Object() {griglia, New DataGridViewCellEventArgs(2, 0)})
+        Dim scheda As Form = Modulo("SchedaPaziente")
+        Attendi(Function() scheda.Visible)
+        Return scheda
+    End Function
 
     ' The program closed and started again as its user does (the one active user is logged in by
     ' itself), its message boxes answered as Accedi answers them: a question Yes.

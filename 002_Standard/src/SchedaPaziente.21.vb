@@ -505,8 +505,8 @@ Partial Public Class SchedaPaziente
     ''' </summary>
     Private Sub PictureBoxAllegato_DoubleClick(sender As Object, e As EventArgs) Handles PictureBoxAllegato.DoubleClick
         Try
-            PictureBoxAllegato.Image.Save(Application.StartupPath & "\imgtemp.jpg")
-            Process.Start(Application.StartupPath & "\imgtemp.jpg")
+            PictureBoxAllegato.Image.Save(Path.Combine(Application.StartupPath, "imgtemp.jpg"))
+            Process.Start(Path.Combine(Application.StartupPath, "imgtemp.jpg"))
         Catch ex As Exception
         End Try
     End Sub

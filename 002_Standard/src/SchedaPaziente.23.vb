@@ -167,7 +167,7 @@ Partial Public Class SchedaPaziente
             Try
                 Dim BmpSalvato As New Bitmap(PictureBoxAllegato.Image)
                 ' The file name is taken from TextBoxAllegato plus ".jpg" in the chosen folder.
-                BmpSalvato.Save(FolderBrowserDialog1.SelectedPath & "\" & TextBoxAllegato.Text & ".jpg")
+                BmpSalvato.Save(Path.Combine(FolderBrowserDialog1.SelectedPath, TextBoxAllegato.Text & ".jpg"))
                 BmpSalvato.Dispose()
                 MsgBox("File " & TextBoxAllegato.Text & ".jpg salvato.", MsgBoxStyle.Information)
             Catch ex As Exception
