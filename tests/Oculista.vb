@@ -200,6 +200,38 @@ Public Class Oculista
         Assert.AreEqual({"Allegato inserito.", "File Fondo oculare.jpg salvato."}, messaggi.Where(Function(m) Not m.Contains("?")).ToArray())
     End Sub
 
+    ' The card's pathologies: a new one saved with the right cornea among its fields, the text of
+    ' that field saved, then the pathology applied on the objective exam fills the right cornea
+    ' only (Applica).
+    <Test>
+    Public Sub SchedaPazientePatologiaSalvataEApplicataAllEsameObiettivo()
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Accedi(messaggi)
+        Try
+            Sqlite("Database.mdb", "INSERT INTO Anagrafica (RagioneSociale,Cognome,Nome,DataNascita) VALUES ('','Rossi','Maria','1970-05-01 00:00:00')")
+            Dim scheda As Form = ApriScheda(principale)
+            messaggi.Clear()
+            Premi(scheda, "Button84")
+            Scrivi(scheda, "TextBoxPatologiaNome", "Cheratocono")
+            CType(Casella(scheda, "CheckBoxCornea_OD"), CheckBox).Checked = True
+            Premi(scheda, "Button96")
+            ' The pathology loaded from the list by a double click, the right cornea's text saved.
+            Dim griglia As DataGridView = Casella(scheda, "DataGridViewPatologie")
+            griglia.CurrentCell = griglia.Item(1, 0)
+            scheda.GetType().GetMethod("DataGridViewPatologie_CellDoubleClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(scheda, New Object() {griglia, New DataGridViewCellEventArgs(1, 0)})
+            CType(Casella(scheda, "ComboBoxCampoPatologia"), ComboBox).SelectedItem = "Cornea_OD"
+            Scrivi(scheda, "TextBoxPatologie", "Cono corneale iniziale")
+            Premi(scheda, "Button92")
+            Scrivi(scheda, "TextBoxCornea_OS", "Trasparente")
+            CType(Casella(scheda, "ComboBoxPatologiaEO"), ComboBox).SelectedItem = "Cheratocono"
+            Premi(scheda, "Button103")
+            Assert.AreEqual("Cono corneale iniziale|Trasparente|", Casella(scheda, "TextBoxCornea_OD").Text & "|" & Casella(scheda, "TextBoxCornea_OS").Text & "|" & Casella(scheda, "TextBoxIride_OD").Text)
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual("Cheratocono|S|Cono corneale iniziale", Sqlite("Database.mdb", "SELECT Descrizione,Campo_Cornea_OD_CK,Testo_Cornea_OD FROM OC_Patologie"))
+    End Sub
+
     ' The Oculista menu shown at the next start (option MenuOculista "Entrambe"), Anagrafica
     ' Pazienti opened from it and the first patient's card opened by a double click.
     Private Shared Function ApriScheda(ByRef principale As Form) As Form
