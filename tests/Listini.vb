@@ -97,6 +97,31 @@ Public Class Listini
         Assert.AreEqual("00000000", Sqlite("Database.mdb", "SELECT Data FROM DateListini WHERE Listino='Marchon'"))
     End Sub
 
+    ' LuxOttica's fixed-width .dat (a header line, then one line an item): the line codes named,
+    ' Persol's barcodes without their leading zero; in Listini only the lines the file holds are
+    ' replaced, the others kept.
+    <Test>
+    Public Sub AggiornamentoListiniLuxotticaSostituisceSoloLeLineeDelFile()
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Dim lux As String = Path.Combine(NuovaCartella(), "Lux.dat")
+        Dim riga As String = "0PO3092".PadRight(9) & "50".PadRight(4) & "901   " & "0805367200001".PadRight(26) & "VISTA".PadRight(22) & "5021145".PadRight(19) & "09550".PadRight(8) & "19900 "
+        File.WriteAllLines(lux, {"LISTINO LUXOTTICA", riga})
+        Sqlite("Upgrade.mdb", "INSERT INTO Listini (CODBAR,Linea,Modello,PrezzoA,Fornitore) VALUES ('805367100001','Persol','PO2000',80,'LuxOttica'),('805367300003','Vogue','VO5000',40,'LuxOttica')")
+        Sqlite("Database.mdb", "UPDATE PermessoListini SET PassList='TORVALIO33' WHERE ID=1")
+        Dim risposte As Timer = Rispondi("")
+        Try
+            Premi(principale, "AggiornamentoListiniToolStripMenuItem")
+            Importa(Modulo("AggiornamentoListini"), "TabPage1", "BackgroundWorker1", lux, "Button3", "TextBox5", "Button1")
+            Assert.AreEqual("Listini LuxOttica Aggiornati!", messaggi.Last())
+        Finally
+            risposte.Stop()
+            Esci(principale)
+        End Try
+        Assert.AreEqual("805367200001|Persol|3092|50|21|145|901|VISTA|95.5|199.0" & vbLf & "805367300003|Vogue|VO5000||||||40.0|",
+                        Sqlite("Upgrade.mdb", "SELECT CODBAR,Linea,Modello,Calibro,Ponte,Asta,Colore,Tipologia,PrezzoA,PrezzoV FROM Listini ORDER BY Linea"))
+    End Sub
+
     ' Merce > Sfoglia Listini lists Listini, by supplier, in the table's columns.
     <Test>
     Public Sub SfogliaListiniMostraIListiniDeiFornitori()
