@@ -99,9 +99,9 @@ Public Class Listini
 
     ' LuxOttica's fixed-width .dat (a header line, then one line an item): the line codes named,
     ' Persol's barcodes without their leading zero; in Listini only the lines the file holds are
-    ' replaced, the others kept.
+    ' replaced, the others kept. Cancella Tutti i Listini then empties Listini and the dates.
     <Test>
-    Public Sub AggiornamentoListiniLuxotticaSostituisceSoloLeLineeDelFile()
+    Public Sub AggiornamentoListiniLuxotticaSostituisceSoloLeLineeDelFilePoiCancellaTutto()
         Dim messaggi As New List(Of String)
         Dim principale As Standard.Principale = Accedi(messaggi)
         Dim lux As String = Path.Combine(NuovaCartella(), "Lux.dat")
@@ -112,14 +112,23 @@ Public Class Listini
         Dim risposte As Timer = Rispondi("")
         Try
             Premi(principale, "AggiornamentoListiniToolStripMenuItem")
-            Importa(Modulo("AggiornamentoListini"), "TabPage1", "BackgroundWorker1", lux, "Button3", "TextBox5", "Button1")
+            Dim form As Form = Modulo("AggiornamentoListini")
+            Importa(form, "TabPage1", "BackgroundWorker1", lux, "Button3", "TextBox5", "Button1")
             Assert.AreEqual("Listini LuxOttica Aggiornati!", messaggi.Last())
+            Assert.AreEqual("805367200001|Persol|3092|50|21|145|901|VISTA|95.5|199.0" & vbLf & "805367300003|Vogue|VO5000||||||40.0|",
+                            Sqlite("Upgrade.mdb", "SELECT CODBAR,Linea,Modello,Calibro,Ponte,Asta,Colore,Tipologia,PrezzoA,PrezzoV FROM Listini ORDER BY Linea"))
+
+            ' The confirmation is answered Yes.
+            CType(Casella(form, "TabControl1"), TabControl).SelectedTab = Casella(form, "TabPage19")
+            CType(Casella(form, "Button73"), Button).PerformClick()
+            Assert.AreEqual("Listini Cancellati!", messaggi.Last())
+            Assert.AreEqual("(Mai)", Casella(form, "Label4").Text)
         Finally
             risposte.Stop()
             Esci(principale)
         End Try
-        Assert.AreEqual("805367200001|Persol|3092|50|21|145|901|VISTA|95.5|199.0" & vbLf & "805367300003|Vogue|VO5000||||||40.0|",
-                        Sqlite("Upgrade.mdb", "SELECT CODBAR,Linea,Modello,Calibro,Ponte,Asta,Colore,Tipologia,PrezzoA,PrezzoV FROM Listini ORDER BY Linea"))
+        Assert.AreEqual("0", Sqlite("Upgrade.mdb", "SELECT count(*) FROM Listini"))
+        Assert.AreEqual("LuxOttica|00000000", Sqlite("Database.mdb", "SELECT Listino,Data FROM DateListini"))
     End Sub
 
     ' Merce > Sfoglia Listini lists Listini, by supplier, in the table's columns.
