@@ -23,13 +23,22 @@ Public Class FatturePA
         Try
             Dim fpa As Form = ComponiESalva(principale, "FatturePA", AddressOf Sezioni)
             Clicca(fpa, "Button52") ' GENERA FILE <XML>, in the folder the dialog proposes
+            ' The seller's header kept (Salva), emptied (Svuota) and brought back (Carica).
+            Dim intestazione As Func(Of String) = Function() String.Join("|", {"TextBox13", "TextBox11", "TextBox23", "TextBox26", "ComboBox3", "TextBox37"}.Select(Function(n) Casella(fpa, n).Text))
+            Dim salvata As String = intestazione()
+            Clicca(fpa, "Button24")
+            Clicca(fpa, "Button26")
+            Assert.AreEqual("|||||", intestazione())
+            Clicca(fpa, "Button25")
+            Assert.AreEqual(salvata, intestazione())
             visti = messaggi.ToArray()
         Finally
             dialoghi.Stop()
             Esci(principale)
         End Try
 
-        Assert.AreEqual({"Dati Inseriti.", "Dati Inseriti.", "Dati Inseriti.", "Dati Inseriti.", "Dati Inseriti.", "Dati Inseriti.", "Salvare il documento N°:1, Anno:" & Date.Today.Year & "?", "File IT01234567890_00001.xml Generato."}, visti)
+        Assert.AreEqual({"Dati Inseriti.", "Dati Inseriti.", "Dati Inseriti.", "Dati Inseriti.", "Dati Inseriti.", "Dati Inseriti.", "Salvare il documento N°:1, Anno:" & Date.Today.Year & "?", "File IT01234567890_00001.xml Generato.", "Dati Salvati.", "Dati Caricati."}, visti)
+        Assert.AreEqual("1|Ottica Aurora Srl|SI", Sqlite("Database.mdb", "SELECT ID,DenominazioneCP,PGCP FROM FtPAIntestazioneCP"))
         ' The document, its e-invoice (the composer issues it as invoice 2 of the year) and its file.
         Assert.AreEqual("1|" & Date.Today.Year, Sqlite("Database.mdb", "SELECT Numero,Anno FROM DocFtPA"))
         Assert.AreEqual("2|IT_01234567890_00001.xml|SI", Sqlite("Database.mdb", "SELECT Numero,NomeFile,Generata FROM FattureElettroniche"))

@@ -1,6 +1,8 @@
-' The optional sections, the amounts and the code lists of the composer, in FatturePA and
-' zFatturePA alike: the two forms have the same controls, and the handler of each form calls the
-' Shared members here.
+Imports System.Data.Common
+
+' The optional sections, the amounts and code lists, the Cedente Prestatore's saved header and the
+' help of the header's tabs, in FatturePA and zFatturePA alike: the two composers have the same
+' controls, and the handler of each form calls the Shared members here.
 Partial Public Class FatturePA
     Inherits System.Windows.Forms.Form
 
@@ -86,6 +88,94 @@ Partial Public Class FatturePA
         Else
             Campo(Modulo, "TextBox125").Text = Strings.Left(Casella.Text, 4)
         End If
+    End Sub
+
+    Private Sub IntestazioneCP_Click(sender As Object, e As EventArgs) Handles Button24.Click, Button25.Click, Button26.Click, Button27.Click
+        If sender Is Button25 Then
+            If objConnection.State = ConnectionState.Closed Then objConnection.Open()
+            CaricaDatiIntestazioneCP()
+        Else
+            IntestazioneCP(Me, objConnection, sender.Text)
+        End If
+    End Sub
+
+    ' The Cedente Prestatore's controls in the order of FtPAIntestazioneCP's columns after its ID,
+    ' as CaricaDatiIntestazioneCP reads them back (the seat's country is column 20).
+    Private Shared ReadOnly CampiCP As String() = {"ComboBox2", "TextBox11", "TextBox12", "RadioButton1", "TextBox13", "TextBox14", "TextBox15", "TextBox16", "TextBox17", "TextBox18",
+        "TextBox19", "TextBox20", "TextBox21", "ComboBox61", "TextBox23", "TextBox24", "TextBox25", "TextBox26", "TextBox27", "ComboBox3", "CheckBox4", "TextBox28", "TextBox29",
+        "TextBox30", "TextBox31", "TextBox32", "CheckBox5", "TextBox34", "TextBox35", "CheckBox6", "CheckBox7", "CheckBox8", "TextBox36", "ComboBox4", "ComboBox5", "TextBox37",
+        "TextBox38", "TextBox39", "TextBox40"}
+
+    ''' <summary>
+    ''' The buttons of the Cedente Prestatore's header, by their words: Salva keeps it in
+    ''' FtPAIntestazioneCP in place of the one kept (the composers read the first row), Carica
+    ''' brings it back (FatturePA's own CaricaDatiIntestazioneCP does it on the Access file),
+    ''' Svuota empties the fields, Elimina removes the one kept. A tick is kept as "SI" or "NO".
+    ''' </summary>
+    Public Shared Sub IntestazioneCP(ByVal Modulo As Form, ByVal Connessione As DbConnection, ByVal Pulsante As String)
+        If Pulsante = "Svuota" Then
+            For Each Nome As String In CampiCP
+                If TypeOf Campo(Modulo, Nome) Is ButtonBase Then Campo(Modulo, Nome).Checked = (Nome = "RadioButton1") Else Campo(Modulo, Nome).Text = ""
+            Next
+            Exit Sub
+        End If
+        If Pulsante = "Elimina" AndAlso MsgBox("Eliminare i dati salvati del Cedente Prestatore?", MsgBoxStyle.YesNo) = MsgBoxResult.No Then Exit Sub
+        If Connessione.State = ConnectionState.Closed Then Connessione.Open()
+        Dim Comando As DbCommand = Connessione.CreateCommand()
+        If Pulsante = "Carica" Then
+            Comando.CommandText = "SELECT * FROM FtPAIntestazioneCP"
+            Dim Lettore As DbDataReader = Comando.ExecuteReader()
+            If Lettore.Read() Then
+                For i As Integer = 0 To CampiCP.Length - 1
+                    Dim Casella As Object = Campo(Modulo, CampiCP(i))
+                    If i = 3 Then
+                        Campo(Modulo, If(Lettore(i + 1).ToString = "SI", "RadioButton1", "RadioButton2")).Checked = True
+                    ElseIf TypeOf Casella Is CheckBox Then
+                        Casella.Checked = (Lettore(i + 1).ToString = "SI")
+                    Else
+                        Casella.Text = Lettore(i + 1).ToString
+                    End If
+                Next
+                MsgBox("Dati Caricati.", MsgBoxStyle.Information)
+            Else
+                MsgBox("Non risultano savati Dati di intestazione del Cedente Prestatore.", MsgBoxStyle.Exclamation)
+            End If
+            Lettore.Close()
+        Else
+            Comando.CommandText = "DELETE FROM FtPAIntestazioneCP"
+            Comando.ExecuteNonQuery()
+            If Pulsante = "Salva" Then
+                Comando.CommandText = "INSERT INTO FtPAIntestazioneCP VALUES (1" & String.Concat(CampiCP.Select(Function(Nome, i) ",@p" & i)) & ")"
+                For i As Integer = 0 To CampiCP.Length - 1
+                    Dim Valore As DbParameter = Comando.CreateParameter()
+                    Dim Casella As Object = Campo(Modulo, CampiCP(i))
+                    Valore.ParameterName = "@p" & i
+                    Valore.Value = If(TypeOf Casella Is ButtonBase, If(Casella.Checked, "SI", "NO"), Casella.Text)
+                    Comando.Parameters.Add(Valore)
+                Next
+                Comando.ExecuteNonQuery()
+            End If
+            MsgBox(If(Pulsante = "Salva", "Dati Salvati.", "Dati Eliminati."), MsgBoxStyle.Information)
+        End If
+        Connessione.Close()
+    End Sub
+
+    Private Sub Aiuto_Click(sender As Object, e As EventArgs) Handles Button29.Click, Button55.Click, Button56.Click, Button57.Click, Button58.Click
+        Aiuto(toolTip1, sender)
+    End Sub
+
+    ''' <summary>
+    ''' Help on a tab of the header: the tips of its fields, as they show when pointed at.
+    ''' </summary>
+    Public Shared Sub Aiuto(ByVal Suggerimenti As ToolTip, ByVal Pulsante As Control)
+        Dim Testi As New List(Of String), DaVedere As New Stack(Of Control)({Pulsante.Parent})
+        Do While DaVedere.Count > 0
+            For Each Casella As Control In DaVedere.Pop().Controls
+                DaVedere.Push(Casella)
+                If Suggerimenti.GetToolTip(Casella) <> "" Then Testi.Add(Suggerimenti.GetToolTip(Casella))
+            Next
+        Loop
+        MsgBox(String.Join(vbCrLf & vbCrLf, Testi), MsgBoxStyle.Information)
     End Sub
 
 End Class

@@ -180,7 +180,7 @@ Partial Public Class FatturePA
         If contarighe > 0 Then
             Sql_t = "SELECT * FROM FtPAIntestazioneCP"
             cmd_t = New OleDb.OleDbCommand(Sql_t, objConnection) : rsT = cmd_t.ExecuteReader() : rsT.Read()
-            ' Only the first FtPAIntestazioneCP row is used. Column 20 is never read.
+            ' Only the first FtPAIntestazioneCP row is used.
             ComboBox2.SelectedItem = rsT(1).ToString
             TextBox11.Text = rsT(2).ToString
             TextBox12.Text = rsT(3).ToString
@@ -204,6 +204,7 @@ Partial Public Class FatturePA
             TextBox25.Text = rsT(17).ToString
             TextBox26.Text = rsT(18).ToString
             TextBox27.Text = rsT(19).ToString
+            ComboBox3.Text = rsT(20).ToString
             If rsT(21).ToString = "SI" Then : CheckBox4.Checked = True : Else : CheckBox4.Checked = False : End If
             TextBox28.Text = rsT(22).ToString
             TextBox29.Text = rsT(23).ToString

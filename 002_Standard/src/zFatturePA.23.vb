@@ -19,4 +19,12 @@ Partial Public Class zFatturePA
         If sender Is ComboBox66 Then numerofattura() Else FatturePA.Pagamento(Me, sender)
     End Sub
 
+    Private Sub IntestazioneCP_Click(sender As Object, e As EventArgs) Handles Button24.Click, Button25.Click, Button26.Click, Button27.Click
+        FatturePA.IntestazioneCP(Me, objConnection, sender.Text)
+    End Sub
+
+    Private Sub Aiuto_Click(sender As Object, e As EventArgs) Handles Button29.Click, Button55.Click, Button56.Click, Button57.Click, Button58.Click
+        FatturePA.Aiuto(toolTip1, sender)
+    End Sub
+
 End Class
