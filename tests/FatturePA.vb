@@ -123,12 +123,18 @@ Public Class FatturePA
             Clicca(fpa, "Button91") ' zip
             Assert.AreEqual(0, messaggi.Count, String.Join(" / ", messaggi))
             Assert.IsTrue(CType(Casella(fpa, "CheckBox65"), CheckBox).Checked, "Zippato")
+            ' Signed, stamped and archived elsewhere, the PdA's archiving is then undone.
+            Sqlite("Database.mdb", "UPDATE PdA SET Firmato='SI',Marcato='SI',Archiviato='SI',NomeArchivio='Disco 1';")
+            Seleziona(fpa, "DataGridView24", 0)
+            Clicca(fpa, "Button93")
+            Assert.AreEqual(0, messaggi.Count, String.Join(" / ", messaggi))
+            Assert.IsFalse(CType(Casella(fpa, "CheckBox68"), CheckBox).Checked, "Archiviato")
         Finally
             dialoghi.Stop()
             Esci(principale)
         End Try
 
-        Assert.AreEqual("PdA2026|PdA2026.zip", Sqlite("Database.mdb", "SELECT IDPdA,Zippato FROM PdA"))
+        Assert.AreEqual("PdA2026|PdA2026.zip|SI|NO|", Sqlite("Database.mdb", "SELECT IDPdA,Zippato,Marcato,Archiviato,NomeArchivio FROM PdA"))
         Assert.AreEqual("PdA2026|IT01234567890_00001.xml.p7m", Sqlite("Database.mdb", "SELECT IDPdA,FileNome FROM FileGruppo"))
         Using zip As IO.Compression.ZipArchive = IO.Compression.ZipFile.OpenRead(Path.Combine(archivio, "PdA", "PdA2026ZIP", "PdA2026.zip"))
             Assert.AreEqual({"IT01234567890_00001.xml.p7m"}, zip.Entries.Select(Function(v) v.FullName).ToArray())

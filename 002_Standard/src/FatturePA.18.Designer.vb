@@ -12819,12 +12819,11 @@ Partial Class FatturePA
         '
         'Button93
         '
-        Me.Button93.Location = New System.Drawing.Point(1208, 60)
+        Me.Button93.Location = New System.Drawing.Point(637, 428)
         Me.Button93.Name = "Button93"
-        Me.Button93.Visible = False
-        Me.Button93.Size = New System.Drawing.Size(140, 23)
+        Me.Button93.Size = New System.Drawing.Size(200, 26)
         Me.Button93.TabIndex = 1359
-        Me.Button93.Text = "Button93"
+        Me.Button93.Text = "Annulla Archiviazione PdA"
         Me.Button93.UseVisualStyleBackColor = True
         '
         'Button94

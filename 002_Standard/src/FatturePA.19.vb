@@ -637,6 +637,23 @@ Partial Public Class FatturePA
         aggiornaCheck()
     End Sub
 
+    ''' <summary>
+    ''' The PdA's archiving undone (CancArchiviato), as Annulla Archiviazione iPdA does for the
+    ''' index: only from the archived state, and not once the PdA is closed.
+    ''' </summary>
+    Private Sub Button93_Click(sender As Object, e As EventArgs) Handles Button93.Click
+        If CheckBox68.Checked = False Then
+            MsgBox("Il PdA selezionato non è stato Archiviato.", MsgBoxStyle.Exclamation)
+            Exit Sub
+        End If
+        If CheckBox69.Checked = True Then
+            MsgBox("Impossibile procedere. il PdA risulta in stato di lavorazione più avanzato.", MsgBoxStyle.Exclamation)
+            Exit Sub
+        End If
+        CancArchiviato()
+        aggiornaCheck()
+    End Sub
+
     Private Sub Button15_Click(sender As Object, e As EventArgs) Handles Button15.Click
         InsericiDatiGenerali()
     End Sub
