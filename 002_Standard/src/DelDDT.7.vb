@@ -114,12 +114,12 @@ Partial Public Class DelDDT
         myReader2 = mySelectCommand2.ExecuteReader()
         myReader2.Read()
         ' The text built here must exactly equal an item of ComboBox8. With a company it is the
-        ' company followed by "(Nome Cognome)". Without a company it is "Nome Cognome", and
+        ' company followed by "(Cognome Nome)". Without a company it is "Cognome Nome", and
         ' otherwise it is the company alone.
         If ((myReader2.Item(0).ToString) <> "") And ((myReader2.Item(1).ToString) <> "") Then
-            ComboBox8.SelectedItem = (myReader2.Item(0).ToString) & " (" & (myReader2.Item(2).ToString) & " " & (myReader2.Item(1).ToString) & ")"
+            ComboBox8.SelectedItem = (myReader2.Item(0).ToString) & " (" & (myReader2.Item(1).ToString) & " " & (myReader2.Item(2).ToString) & ")"
         ElseIf (myReader2.Item(0).ToString) = "" And ((myReader2.Item(1).ToString) <> "") Then
-            ComboBox8.SelectedItem = (myReader2.Item(2).ToString) & " " & (myReader2.Item(1).ToString)
+            ComboBox8.SelectedItem = (myReader2.Item(1).ToString) & " " & (myReader2.Item(2).ToString)
         Else : ComboBox8.SelectedItem = (myReader2.Item(0).ToString)
         End If
 

@@ -179,8 +179,8 @@ Partial Public Class ModDDT
             ' These are positional columns of Fornitori; Item(31) needs the table to have at least
             ' 32 columns.
             RagioneSociale = objReader5.Item(1).ToString()
-            cognome = objReader5.Item(3).ToString()
-            Nome2 = objReader5.Item(2).ToString()
+            cognome = objReader5.Item(2).ToString()
+            Nome2 = objReader5.Item(3).ToString()
             Via = objReader5.Item(8).ToString()
             Nr = objReader5.Item(9).ToString()
             Cap = objReader5.Item(10).ToString()

@@ -255,13 +255,13 @@ L0:
         objCommand0 = New OleDb.OleDbCommand(Commando, objConnection)
         reader0 = objCommand0.ExecuteReader
         reader0.Read()
-        ' With RagSociale "R", Nome "N" and Cognome "C" the text is "R (N C)". With no RagSociale
-        ' it is "N C", and with no Cognome it is "R" alone. SelectedItem only selects an item
+        ' With RagSociale "R", Nome "N" and Cognome "C" the text is "R (C N)". With no RagSociale
+        ' it is "C N", and with no Cognome it is "R" alone. SelectedItem only selects an item
         ' equal to this string, so the format must match ComboBox8's items.
         If (reader0.Item(0).ToString <> "") And (reader0.Item(1).ToString <> "") Then
-            ComboBox8.SelectedItem = reader0.Item(0).ToString & " (" & reader0.Item(2).ToString & " " & reader0.Item(1).ToString & ")"
+            ComboBox8.SelectedItem = reader0.Item(0).ToString & " (" & reader0.Item(1).ToString & " " & reader0.Item(2).ToString & ")"
         ElseIf (reader0.Item(0).ToString = "") And (reader0.Item(1).ToString <> "") Then
-            ComboBox8.SelectedItem = reader0.Item(2).ToString & " " & reader0.Item(1).ToString
+            ComboBox8.SelectedItem = reader0.Item(1).ToString & " " & reader0.Item(2).ToString
         Else
             ComboBox8.SelectedItem = reader0.Item(0).ToString
         End If

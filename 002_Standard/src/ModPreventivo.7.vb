@@ -396,14 +396,14 @@ ErrorHandler:
         objDataReader2 = objCommand2.ExecuteReader()
         objDataReader2.Read()
 
-        ' The text must match an entry already in ComboBox8. It is "RagSociale (Nome Cognome)"
-        ' when both names are present, "Nome Cognome" when RagSociale is empty, and otherwise
+        ' The text must match an entry already in ComboBox8. It is "RagSociale (Cognome Nome)"
+        ' when both names are present, "Cognome Nome" when RagSociale is empty, and otherwise
         ' RagSociale alone.
         If objDataReader2(0).ToString <> "" And objDataReader2(1).ToString <> "" Then
-            ComboBox8.SelectedItem = objDataReader2(0).ToString & " " & "(" & objDataReader2(2).ToString _
-             & " " & objDataReader2(1).ToString & ")"
+            ComboBox8.SelectedItem = objDataReader2(0).ToString & " " & "(" & objDataReader2(1).ToString _
+             & " " & objDataReader2(2).ToString & ")"
         ElseIf objDataReader2(0).ToString = "" And objDataReader2(1).ToString <> "" Then
-            ComboBox8.SelectedItem = objDataReader2(2).ToString & " " & objDataReader2(1).ToString
+            ComboBox8.SelectedItem = objDataReader2(1).ToString & " " & objDataReader2(2).ToString
         Else
             ComboBox8.SelectedItem = objDataReader2(0).ToString
         End If

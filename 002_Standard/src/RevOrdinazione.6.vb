@@ -204,8 +204,8 @@ Partial Public Class RevOrdinazione
             esato2.Read()
 
             rag2 = esato2.Item(1).ToString
-            cognome = esato2.Item(3).ToString
-            nome = esato2.Item(2).ToString
+            cognome = esato2.Item(2).ToString
+            nome = esato2.Item(3).ToString
             Via = esato2.Item(8).ToString
             N = esato2.Item(9).ToString
             CAP = esato2.Item(10).ToString

@@ -108,13 +108,13 @@ Partial Public Class RevOrdinazione
         cg = New OleDbCommand(query, objConnection)
         dr00 = cg.ExecuteReader()
         dr00.Read()
-        ' Uses one of three label forms: "RagSociale (Nome Cognome)", "Nome Cognome" or RagSociale
+        ' Uses one of three label forms: "RagSociale (Cognome Nome)", "Cognome Nome" or RagSociale
         ' alone. The text must equal an item already in ComboBox8 to be selected.
         If dr00(0).ToString <> "" And dr00(1).ToString <> "" Then
-            ComboBox8.SelectedItem = dr00(0).ToString & " (" & dr00(2).ToString & " " & dr00(1).ToString & ")"
+            ComboBox8.SelectedItem = dr00(0).ToString & " (" & dr00(1).ToString & " " & dr00(2).ToString & ")"
         Else
             If dr00(0).ToString = "" And dr00(1).ToString <> "" Then
-                ComboBox8.SelectedItem = dr00(2).ToString & " " & dr00(1).ToString
+                ComboBox8.SelectedItem = dr00(1).ToString & " " & dr00(2).ToString
             Else
                 ComboBox8.SelectedItem = dr00(0).ToString
             End If

@@ -256,13 +256,13 @@ errorHandler:
             objReader = objCommand.ExecuteReader()
             objReader.Read()
 
-            ' This builds the ComboBox8 text: with company and surname it reads "RagSociale (Nome
-            ' Cognome)", with a surname only "Nome Cognome", and otherwise RagSociale alone. The
+            ' This builds the ComboBox8 text: with company and surname it reads "RagSociale (Cognome
+            ' Nome)", with a surname only "Cognome Nome", and otherwise RagSociale alone. The
             ' text must equal an item in ComboBox8's list to select it.
             If objReader.Item(0).ToString() <> "" And objReader.Item(1).ToString() <> "" Then
-                ComboBox8.SelectedItem = objReader.Item(0).ToString() & " (" & objReader.Item(2).ToString() & " " & objReader.Item(1).ToString() & ")"
+                ComboBox8.SelectedItem = objReader.Item(0).ToString() & " (" & objReader.Item(1).ToString() & " " & objReader.Item(2).ToString() & ")"
             ElseIf objReader.Item(0).ToString() = "" And objReader.Item(1).ToString() <> "" Then
-                ComboBox8.SelectedItem = objReader.Item(2).ToString() & " " & objReader.Item(1).ToString()
+                ComboBox8.SelectedItem = objReader.Item(1).ToString() & " " & objReader.Item(2).ToString()
             Else
                 ComboBox8.SelectedItem = objReader.Item(0).ToString()
             End If

@@ -143,8 +143,8 @@ Partial Public Class zModDDT
             dr2 = cmd55.ExecuteReader
             dr2.Read()
             Cliente = dr2.Item(1).ToString
-            Cognome = dr2.Item(3).ToString
-            Nome = dr2.Item(2).ToString
+            Cognome = dr2.Item(2).ToString
+            Nome = dr2.Item(3).ToString
             ' Fornitori index 8 goes to Via, 9 to N, 10 to CAP, 7 to Città, 11 to Stato and 31 to
             ' Provincia.
             Num = dr2.Item(8).ToString

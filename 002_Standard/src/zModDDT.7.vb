@@ -262,15 +262,15 @@ ErrorHandler:
             objSqldatareader2.Read()
 
             ' The text built here must match an item in ComboBox8 exactly to be selected. The
-            ' forms are "RagSociale (Nome Cognome)", "Nome Cognome", or RagSociale alone, which is
+            ' forms are "RagSociale (Cognome Nome)", "Cognome Nome", or RagSociale alone, which is
             ' also the case when both are empty.
             If objSqldatareader2.Item(0).ToString <> "" And objSqldatareader2.Item(1).ToString <> "" Then
 
-                ComboBox8.SelectedItem = objSqldatareader2.Item(0).ToString & " (" & objSqldatareader2.Item(2).ToString & " " & objSqldatareader2.Item(1).ToString & ")"
+                ComboBox8.SelectedItem = objSqldatareader2.Item(0).ToString & " (" & objSqldatareader2.Item(1).ToString & " " & objSqldatareader2.Item(2).ToString & ")"
 
             ElseIf objSqldatareader2.Item(0).ToString = "" And objSqldatareader2.Item(1).ToString <> "" Then
 
-                ComboBox8.SelectedItem = objSqldatareader2.Item(2).ToString & " " & objSqldatareader2.Item(1).ToString
+                ComboBox8.SelectedItem = objSqldatareader2.Item(1).ToString & " " & objSqldatareader2.Item(2).ToString
 
             Else
 

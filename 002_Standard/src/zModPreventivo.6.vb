@@ -238,11 +238,11 @@ Partial Public Class zModPreventivo
 
             Dim report As MySql.Data.MySqlClient.MySqlDataReader = rs5A.ExecuteReader
             report.Read()
-            ' Positional read. Column 3 goes to Cognome, column 7 to Città and column 31 to
+            ' Positional read. Column 2 goes to Cognome, column 7 to Città and column 31 to
             ' Provincia. The text-box branch below fills the same variables in the same roles.
             descrize1 = report(1).ToString
-            IVAst = report(3).ToString
-            descrize2 = report(2).ToString
+            IVAst = report(2).ToString
+            descrize2 = report(3).ToString
             descrize21 = report(8).ToString
             descrize22 = report(9).ToString
             descrize23 = report(10).ToString

@@ -322,13 +322,13 @@ errhand:
         mycmdB0 = New MySqlCommand(sql2, objConnection)
         mydrB0 = mycmdB0.ExecuteReader
         mydrB0.Read()
-        ' The text must match the ComboBox8 entry exactly: "RagSociale (Nome Cognome)" when both
-        ' RagSociale and Cognome are set, "Nome Cognome" when only Cognome is set, otherwise
+        ' The text must match the ComboBox8 entry exactly: "RagSociale (Cognome Nome)" when both
+        ' RagSociale and Cognome are set, "Cognome Nome" when only Cognome is set, otherwise
         ' RagSociale alone.
         If mydrB0.Item(0).ToString <> "" And mydrB0.Item(1).ToString <> "" Then
-            ComboBox8.SelectedItem = mydrB0.Item(0).ToString & " (" & mydrB0.Item(2).ToString & " " & mydrB0.Item(1).ToString & ")"
+            ComboBox8.SelectedItem = mydrB0.Item(0).ToString & " (" & mydrB0.Item(1).ToString & " " & mydrB0.Item(2).ToString & ")"
         ElseIf mydrB0.Item(0).ToString = "" And mydrB0.Item(1).ToString <> "" Then
-            ComboBox8.SelectedItem = mydrB0.Item(2).ToString & " " & mydrB0.Item(1).ToString
+            ComboBox8.SelectedItem = mydrB0.Item(1).ToString & " " & mydrB0.Item(2).ToString
 
         Else
             ComboBox8.SelectedItem = mydrB0.Item(0).ToString

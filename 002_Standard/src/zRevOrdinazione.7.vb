@@ -182,8 +182,8 @@ Partial Public Class zRevOrdinazione
             ReaderCli.Read()
             ' These are fixed column positions in Fornitori, as above.
             txtRagSoc = ReaderCli.Item(1).ToString
-            txtConome = ReaderCli.Item(3).ToString
-            txtNome = ReaderCli.Item(2).ToString
+            txtConome = ReaderCli.Item(2).ToString
+            txtNome = ReaderCli.Item(3).ToString
             txtNumero = ReaderCli.Item(8).ToString
             txtVia = ReaderCli.Item(9).ToString
             txtCap = ReaderCli.Item(10).ToString

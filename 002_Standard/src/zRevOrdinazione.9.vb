@@ -135,14 +135,14 @@ Partial Public Class zRevOrdinazione
             objcmdClientecontatto2 = New MySqlCommand(sSQL, objConnection)
             objReader2 = objcmdClientecontatto2.ExecuteReader()
             objReader2.Read()
-            ' The label for ComboBox8 is "RagSociale (Nome Cognome)" when both company name and
-            ' surname are present. It is "Nome Cognome" when only the surname is present, and
+            ' The label for ComboBox8 is "RagSociale (Cognome Nome)" when both company name and
+            ' surname are present. It is "Cognome Nome" when only the surname is present, and
             ' otherwise the company name alone.
             If objReader2(0).ToString <> "" And objReader2(1).ToString <> "" Then
-                ComboBox8.SelectedItem = objReader2(0).ToString & " (" & objReader2(2).ToString & " " & objReader2(1).ToString & ")"
+                ComboBox8.SelectedItem = objReader2(0).ToString & " (" & objReader2(1).ToString & " " & objReader2(2).ToString & ")"
             Else
                 If objReader2(0).ToString = "" And objReader2(1).ToString <> "" Then
-                    ComboBox8.SelectedItem = objReader2(2).ToString & " " & objReader2(1).ToString
+                    ComboBox8.SelectedItem = objReader2(1).ToString & " " & objReader2(2).ToString
                 Else
                     ComboBox8.SelectedItem = objReader2(0).ToString
                 End If
