@@ -45,10 +45,10 @@ Public Class Documenti
     Private Shared Sub ModificaDDT(ByVal remota As Boolean)
         Prova(remota, Sub(principale, messaggi)
                           Emesso(principale, messaggi, "DDT", remota)
-                          Dim ddt As Form = Rivedi(principale, "ModificaToolStripMenuItem", If(remota, "zModDDT", "ModDDT"), "Bianchi")
+                          Dim ddt As Form = Rivedi(principale, "ModificaToolStripMenuItem", If(remota, "zModDDT", "ModDDT"), "Lenti Srl (Bianchi Mario)", "CheckBox2")
                           Casella(ddt, "TextBox23").Text = "Sostituzione"
                           Clic(ddt, "Button6")
-                          Assert.AreEqual({"IL DDT sarà emessa con i dati visualizzati.", "DDT modificato"}, messaggi.ToArray())
+                          Assert.AreEqual({"DDT modificato"}, messaggi.ToArray())
                       End Sub, DialogResult.No)
         Assert.AreEqual("Verdi|Luigi|Milano", Leggi(remota, "SELECT Cognome,Nome,Città FROM ClienteDDT"))
         Assert.AreEqual("Montatura|2" & vbLf & "Astuccio|1" & vbLf & "Lenti|3", Leggi(remota, "SELECT Descrizione,Quantità FROM ContenutoDDT ORDER BY ID"))
@@ -68,7 +68,7 @@ Public Class Documenti
     Private Shared Sub CancellaDDT(ByVal remota As Boolean)
         Prova(remota, Sub(principale, messaggi)
                           Emesso(principale, messaggi, "DDT", remota)
-                          Elimina(principale, "CancellaToolStripMenuItem", If(remota, "zDelDDT", "DelDDT"), "Bianchi")
+                          Elimina(principale, "CancellaToolStripMenuItem", If(remota, "zDelDDT", "DelDDT"), "Lenti Srl (Bianchi Mario)")
                           Assert.AreEqual({"Eliminare il DDT N°1 dell'anno " & Now.Year & " ?", "DDT eliminato"}, messaggi.ToArray())
                       End Sub)
         Vuote(remota, "DDT", "ContenutoDDT", "ClienteDDT", "IntestazioneDDT", "Table02")
@@ -157,8 +157,9 @@ Public Class Documenti
     Private Shared Sub RevisionaPreventivo(ByVal remota As Boolean)
         Prova(remota, Sub(principale, messaggi)
                           Emesso(principale, messaggi, "Preventivo", remota)
-                          Clic(Rivedi(principale, "ToolStripMenuItem43", If(remota, "zModPreventivo", "ModPreventivo"), "Rossi"), "Button6")
-                          Assert.AreEqual({"Il preventivo sarà emessa con i dati visualizzati del destinatario.", "Preventivo modificato"}, messaggi.ToArray())
+                          Dim preventivo As Form = Rivedi(principale, "ToolStripMenuItem43", If(remota, "zModPreventivo", "ModPreventivo"), "Rossi Anna", "CheckBox4")
+                          Clic(preventivo, "Button6")
+                          Assert.AreEqual({"Preventivo modificato"}, messaggi.ToArray())
                       End Sub, DialogResult.No)
         Assert.AreEqual("Neri|Paolo", Leggi(remota, "SELECT Cognome,Nome FROM ClientePreventivo"))
         Assert.AreEqual("Montatura|2" & vbLf & "Astuccio|1" & vbLf & "Lenti|3", Leggi(remota, "SELECT Descrizione,Quantità FROM ContenutoPreventivo ORDER BY ID"))
@@ -177,7 +178,7 @@ Public Class Documenti
     Private Shared Sub CancellaPreventivo(ByVal remota As Boolean)
         Prova(remota, Sub(principale, messaggi)
                           Emesso(principale, messaggi, "Preventivo", remota)
-                          Elimina(principale, "ToolStripMenuItem44", If(remota, "zDelPreventivo", "DelPreventivo"), "Rossi")
+                          Elimina(principale, "ToolStripMenuItem44", If(remota, "zDelPreventivo", "DelPreventivo"), "Rossi Anna")
                           Assert.AreEqual({"Eliminare il preventivo N°1 dell'anno " & Now.Year & " ?", "Preventivo eliminato"}, messaggi.ToArray())
                       End Sub)
         Vuote(remota, "Preventivi", "ContenutoPreventivo", "ClientePreventivo", "IntestazionePreventivi", "IvaPreventivi", "Table01")
@@ -239,10 +240,10 @@ Public Class Documenti
     Private Shared Sub RevisionaOrdinazione(ByVal remota As Boolean)
         Prova(remota, Sub(principale, messaggi)
                           Emesso(principale, messaggi, "Ordinazione", remota)
-                          Dim ordine As Form = Rivedi(principale, "ToolStripMenuItem58", If(remota, "zRevOrdinazione", "RevOrdinazione"), "Bianchi")
+                          Dim ordine As Form = Rivedi(principale, "ToolStripMenuItem58", If(remota, "zRevOrdinazione", "RevOrdinazione"), "Lenti Srl (Bianchi Mario)", "CheckBox5")
                           Assert.IsTrue(CType(Casella(ordine, "CheckBox4"), CheckBox).Checked)
                           Clic(ordine, "Button6")
-                          Assert.AreEqual({"L'Ordinazione sarà emessa con i dati visualizzati del destinatario.", "Ordinazione modificata"}, messaggi.ToArray())
+                          Assert.AreEqual({"Ordinazione modificata"}, messaggi.ToArray())
                       End Sub, DialogResult.No)
         Assert.AreEqual("Verdi|Luigi", Leggi(remota, "SELECT Cognome,Nome FROM ClienteOrdinazione"))
         Assert.AreEqual("Montatura|2" & vbLf & "Astuccio|1" & vbLf & "Lenti|3", Leggi(remota, "SELECT Descrizione,Quantità FROM ContenutoOrdinazione ORDER BY ID"))
@@ -262,7 +263,7 @@ Public Class Documenti
     Private Shared Sub CancellaOrdinazione(ByVal remota As Boolean)
         Prova(remota, Sub(principale, messaggi)
                           Emesso(principale, messaggi, "Ordinazione", remota)
-                          Elimina(principale, "ToolStripMenuItem59", If(remota, "zDelOrdinazione", "DelOrdinazione"), "Bianchi")
+                          Elimina(principale, "ToolStripMenuItem59", If(remota, "zDelOrdinazione", "DelOrdinazione"), "Lenti Srl (Bianchi Mario)")
                           Assert.AreEqual({"Eliminare l'ordinazione N°1 dell'anno " & Now.Year & " ?", "Ordinazione eliminata"}, messaggi.ToArray())
                       End Sub)
         Vuote(remota, "Ordinazioni", "ContenutoOrdinazione", "ClienteOrdinazione", "IntestazioneOrdinazione", "IvaOrdinazioni", "MerceOrdinata", "Table01")
@@ -385,25 +386,29 @@ Public Class Documenti
         messaggi.Clear()
     End Sub
 
-    ' The revision form of the menu item voce on the document just emitted (its surname cognome,
-    ' its two rows), with the first name of the list picked instead and one more row (3 Lenti at
+    ' The revision form of the menu item voce on the document just emitted (its client preselected
+    ' in the list as cliente, its surname shown, its two rows), with the first name of the list
+    ' picked instead, taken Da Anagrafica (the check box anagrafica), and one more row (3 Lenti at
     ' 20,00 and 22%), not yet saved.
-    Private Shared Function Rivedi(ByVal principale As Form, ByVal voce As String, ByVal nome As String, ByVal cognome As String) As Form
+    Private Shared Function Rivedi(ByVal principale As Form, ByVal voce As String, ByVal nome As String, ByVal cliente As String, ByVal anagrafica As String) As Form
         Premi(principale, voce)
         Dim documento As Form = Carica(nome)
-        Assert.AreEqual(cognome, Casella(documento, "TextBox19").Text)
+        Assert.AreEqual(cliente, CType(Casella(documento, "ComboBox8"), ComboBox).Text)
+        StringAssert.Contains(Casella(documento, "TextBox19").Text, cliente)
         Assert.AreEqual(2, CType(Casella(documento, "DataGridView1"), DataGridView).RowCount)
         Scegli(documento, "ComboBox8", 0)
+        CType(Casella(documento, anagrafica), CheckBox).Checked = True
         Riga(documento, "3", "Lenti", "20,00", "22")
         Return documento
     End Function
 
-    ' The document just emitted (its surname cognome) deleted through the form of the menu item
-    ' voce, the question answered Yes.
-    Private Shared Sub Elimina(ByVal principale As Form, ByVal voce As String, ByVal nome As String, ByVal cognome As String)
+    ' The document just emitted (its client selected in the hidden list as cliente, its surname shown)
+    ' deleted through the form of the menu item voce, the question answered Yes.
+    Private Shared Sub Elimina(ByVal principale As Form, ByVal voce As String, ByVal nome As String, ByVal cliente As String)
         Premi(principale, voce)
         Dim documento As Form = Carica(nome)
-        Assert.AreEqual(cognome, Casella(documento, "TextBox19").Text)
+        Assert.AreEqual(cliente, CType(Casella(documento, "ComboBox8"), ComboBox).SelectedItem)
+        StringAssert.Contains(Casella(documento, "TextBox19").Text, cliente)
         Clic(documento, "Button6")
     End Sub
 
