@@ -279,8 +279,8 @@ Public Class Documenti
         ListaOrdinazioni(True)
     End Sub
 
-    ' The order mailed to its supplier from the list (Button19, ScriviMail2) reaches the SMTP
-    ' stand-in on port 25, which the mail settings (SMTP, DatiMail) point at.
+    ' The order mailed to its supplier from the list (Button19, ScriviMail2), its rows in the body,
+    ' reaches the SMTP stand-in on port 25, which the mail settings (SMTP, DatiMail) point at.
     Private Shared Sub ListaOrdinazioni(ByVal remota As Boolean)
         Dim posta As String = Path.Combine(Application.StartupPath, "Posta")
         If Directory.Exists(posta) Then Directory.Delete(posta, True)
@@ -298,6 +298,7 @@ Public Class Documenti
                               Clic(lista, "Button19")
                               Dim mail As Form = Modulo(If(remota, "zScriviMail2", "ScriviMail2"))
                               Assert.AreEqual("ordini@lenti.example", Casella(mail, "TextBox4").Text)
+                              StringAssert.Contains("Montatura", Casella(mail, "TextBox3").Text)
                               Casella(mail, "TextBox6").Text = "Ordine 1"
                               Clic(mail, "Button1")
                               AttendiLavoro(Casella(mail, "BackgroundWorker1"), 300)

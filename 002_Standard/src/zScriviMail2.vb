@@ -128,7 +128,7 @@ Public Class zScriviMail2
         reader3.Close()
 
         ' Subject and body are filled only when the order grid has rows.
-        If VisualOrdinazione.DataGridView1.RowCount > 0 Then
+        If zVisualOrdinazione.DataGridView1.RowCount > 0 Then
 
             Dim nord As Integer
 
@@ -162,7 +162,7 @@ Public Class zScriviMail2
             reader1.Close()
             Dim x As Integer
 
-            For x = 0 To VisualOrdinazione.DataGridView1.RowCount - 1
+            For x = 0 To zVisualOrdinazione.DataGridView1.RowCount - 1
                 TextBox3.Text &= zVisualOrdinazione.DataGridView1.Item(0, x).Value
                 TextBox3.Text &= zVisualOrdinazione.DataGridView1.Item(1, x).Value & " "
 
@@ -171,7 +171,7 @@ Public Class zScriviMail2
                     TextBox3.Text &= "COD:" & zVisualOrdinazione.DataGridView1.Item(2, x).Value & " - "
                 End If
 
-                TextBox3.Text &= VisualOrdinazione.DataGridView1.Item(3, x).Value & " - "
+                TextBox3.Text &= zVisualOrdinazione.DataGridView1.Item(3, x).Value & " - "
                 TextBox3.Text &= "Prezzo Un. €" & zVisualOrdinazione.DataGridView1.Item(4, x).Value & " "
                 TextBox3.Text &= "Imponibile €" & zVisualOrdinazione.DataGridView1.Item(5, x).Value & " "
                 TextBox3.Text &= "iva al " & zVisualOrdinazione.DataGridView1.Item(6, x).Value & "% "
