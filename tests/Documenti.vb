@@ -46,6 +46,7 @@ Public Class Documenti
         Prova(remota, Sub(principale, messaggi)
                           Emesso(principale, messaggi, "DDT", remota)
                           Dim ddt As Form = Rivedi(principale, "ModificaToolStripMenuItem", If(remota, "zModDDT", "ModDDT"), "Lenti Srl (Bianchi Mario)", "CheckBox2")
+                          Scheda(principale, ddt, remota, "AnagraficaFornitoriToolStripMenuItem", "AnagraficaFornitori", "ModFornitore", "Verdi")
                           Casella(ddt, "TextBox23").Text = "Sostituzione"
                           Clic(ddt, "Button6")
                           Assert.AreEqual({"DDT modificato"}, messaggi.ToArray())
@@ -158,6 +159,7 @@ Public Class Documenti
         Prova(remota, Sub(principale, messaggi)
                           Emesso(principale, messaggi, "Preventivo", remota)
                           Dim preventivo As Form = Rivedi(principale, "ToolStripMenuItem43", If(remota, "zModPreventivo", "ModPreventivo"), "Rossi Anna", "CheckBox4")
+                          Scheda(principale, preventivo, remota, "ClientiToolStripMenuItem1", "AnagraficaClienti", "ModCliente", "Neri")
                           Clic(preventivo, "Button6")
                           Assert.AreEqual({"Preventivo modificato"}, messaggi.ToArray())
                       End Sub, DialogResult.No)
@@ -402,6 +404,21 @@ Public Class Documenti
         Riga(documento, "3", "Lenti", "20,00", "22")
         Return documento
     End Function
+
+    ' Modifica Dati Cliente/Fornitore (Button3) of documento opens the card of the storage in use
+    ' (scheda, or its z twin) on the row with surname cognome chosen in the register (elenco) that
+    ' the menu item voce opens; the card is closed again.
+    Private Shared Sub Scheda(ByVal principale As Form, ByVal documento As Form, ByVal remota As Boolean, ByVal voce As String, ByVal elenco As String, ByVal scheda As String, ByVal cognome As String)
+        Dim z As String = If(remota, "z", "")
+        Premi(principale, voce)
+        Dim registro As DataGridView = Casella(Modulo(z & elenco), "DataGridView1")
+        registro.CurrentCell = registro.Rows.Cast(Of DataGridViewRow).Single(Function(r) r.Cells.Cast(Of DataGridViewCell).Any(Function(c) c.Value IsNot Nothing AndAlso c.Value.ToString() = cognome)).Cells(1)
+        Clic(documento, "Button3")
+        Dim carta As Form = Modulo(z & scheda)
+        Assert.IsTrue(carta.Visible, z & scheda)
+        Assert.AreEqual(cognome, Casella(carta, "TextBox2").Text)
+        carta.Close()
+    End Sub
 
     ' The document just emitted (its client selected in the hidden list as cliente, its surname shown)
     ' deleted through the form of the menu item voce, the question answered Yes.

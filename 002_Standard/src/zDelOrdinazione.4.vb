@@ -40,7 +40,7 @@ Partial Public Class zDelOrdinazione
 #Region " Button Cliente "
 
     Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
-        ModCliente.Show()
+        zModCliente.Show()
     End Sub
 
 #End Region

@@ -53,7 +53,7 @@ Partial Public Class zDelPreventivo
     End Sub
 
     Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
-        ModCliente.Show()
+        zModCliente.Show()
 
     End Sub
 

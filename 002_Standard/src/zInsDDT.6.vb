@@ -544,7 +544,7 @@ errore:
     End Sub
 
     Private Sub Button3_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
-        ModFornitore.Show()
+        zModFornitore.Show()
     End Sub
 
     ''' <summary>

@@ -40,13 +40,13 @@ Partial Public Class zInsOrdinazione
     End Sub
 
     Private Sub Button3_Click(sender As Object, e As System.EventArgs) Handles Button3.Click
-        ModCliente.Show()
+        zModCliente.Show()
     End Sub
 
     'TASTO MODIFICA CLIENTI
 
     Private Sub ComboBox1_SelectedIndexChanged(sender As Object, e As System.EventArgs) Handles ComboBox1.SelectedIndexChanged
-        ' Button3 opens ModCliente, so it is enabled only once a customer is selected.
+        ' Button3 opens zModCliente, so it is enabled only once a customer is selected.
         Button3.Enabled = True
         riempidaticlienti()
         ' Button6 is enabled only when the order has at least one row and a payment method is

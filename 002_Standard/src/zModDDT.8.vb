@@ -347,7 +347,7 @@ chiudixerrore:
     End Sub
 
     Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
-        ModFornitore.Show()
+        zModFornitore.Show()
 
     End Sub
 

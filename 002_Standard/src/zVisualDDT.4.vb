@@ -28,7 +28,7 @@ Partial Public Class zVisualDDT
 
 
     Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
-        ModCliente.Show()
+        zModCliente.Show()
 
     End Sub
 

@@ -26,7 +26,7 @@ Partial Public Class zVisualOrdinazione
     End Sub
 
     Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
-        ModCliente.Show()
+        zModCliente.Show()
     End Sub
 
     Private Sub ComboBox1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
