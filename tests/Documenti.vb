@@ -420,13 +420,14 @@ Public Class Documenti
         carta.Close()
     End Sub
 
-    ' The document just emitted (its client selected in the hidden list as cliente, its surname shown)
-    ' deleted through the form of the menu item voce, the question answered Yes.
+    ' The document just emitted (its client selected in the hidden list as cliente, its surname and
+    ' register ID 1 shown) deleted through the form of the menu item voce, the question answered Yes.
     Private Shared Sub Elimina(ByVal principale As Form, ByVal voce As String, ByVal nome As String, ByVal cliente As String)
         Premi(principale, voce)
         Dim documento As Form = Carica(nome)
         Assert.AreEqual(cliente, CType(Casella(documento, "ComboBox8"), ComboBox).SelectedItem)
         StringAssert.Contains(Casella(documento, "TextBox19").Text, cliente)
+        Assert.AreEqual("1", Casella(documento, "TextBox6").Text)
         Clic(documento, "Button6")
     End Sub
 

@@ -48,7 +48,7 @@ Partial Public Class DelOrdinazione
         Dim sqlcommand As String
 
         'Verifico il cliente nella tabella Fornitori
-        sqlcommand = "SELECT * FROM Fornitori WHERE ID=" & CLIENTE(ComboBox1.SelectedIndex) & ""
+        sqlcommand = "SELECT * FROM Fornitori WHERE ID=" & CLIENTE(ComboBox8.SelectedIndex) & ""
         Dim ODBCcommand As New System.Data.OleDb.OleDbCommand(sqlcommand, objConnection)
         Dim reader As System.Data.OleDb.OleDbDataReader = ODBCcommand.ExecuteReader()
         ' If no row matches, the next Item call raises an error, which Chiudi reports.
@@ -65,7 +65,7 @@ Partial Public Class DelOrdinazione
         TextBox18.Text = reader.Item(11).ToString
         TextBox8.Text = reader.Item(17).ToString
         TextBox9.Text = reader.Item(4).ToString
-        TextBox6.Text = CLIENTE(ComboBox1.SelectedIndex)
+        TextBox6.Text = CLIENTE(ComboBox8.SelectedIndex)
         TextBox22.Text = reader.Item(31).ToString
         reader.Close()
 

@@ -356,7 +356,7 @@ CheckError:
         Dim ClienteCmd As OleDb.OleDbCommand
         Dim A As OleDb.OleDbDataReader
         Dim Squery As String
-        Squery = "SELECT * FROM Anagrafica WHERE ID=" & CLIENTE(ComboBox1.SelectedIndex) & ""
+        Squery = "SELECT * FROM Anagrafica WHERE ID=" & CLIENTE(ComboBox8.SelectedIndex) & ""
         ClienteCmd = New OleDb.OleDbCommand(Squery, objConnection)
         A = ClienteCmd.ExecuteReader()
         A.Read()
@@ -373,7 +373,7 @@ CheckError:
         TextBox18.Text = A.Item(11).ToString()
         TextBox8.Text = A.Item(17).ToString()
         TextBox9.Text = A.Item(4).ToString()
-        TextBox6.Text = CLIENTE(ComboBox1.SelectedIndex)
+        TextBox6.Text = CLIENTE(ComboBox8.SelectedIndex)
         TextBox22.Text = A.Item(31).ToString
 
         A.Close()

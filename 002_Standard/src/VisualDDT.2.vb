@@ -89,8 +89,8 @@ L0:
             objConnection.Open()
         End If
 
-        ' The index from ComboBox1.SelectedIndex picks the supplier ID out of CLIENTE.
-        sql = "SELECT * FROM Fornitori WHERE ID=" & CLIENTE(ComboBox1.SelectedIndex) & ""
+        ' The index from ComboBox8.SelectedIndex picks the supplier ID out of CLIENTE.
+        sql = "SELECT * FROM Fornitori WHERE ID=" & CLIENTE(ComboBox8.SelectedIndex) & ""
         Dim objCmd As New OleDb.OleDbCommand(sql, objConnection)
         Dim objRead = objCmd.ExecuteReader
         objRead.Read()
@@ -106,7 +106,7 @@ L0:
         TextBox18.Text = objRead.Item(11).ToString
         TextBox8.Text = objRead.Item(17).ToString
         TextBox9.Text = objRead.Item(4).ToString
-        TextBox6.Text = CLIENTE(ComboBox1.SelectedIndex)
+        TextBox6.Text = CLIENTE(ComboBox8.SelectedIndex)
         TextBox22.Text = objRead.Item(31).ToString
         objRead.Close()
 

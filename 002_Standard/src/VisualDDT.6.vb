@@ -94,12 +94,12 @@ Partial Public Class VisualDDT
         objcommand3 = New OleDbCommand(stringasql, objConnection)
         objdataadapter2 = objcommand3.ExecuteScalar()
 
-        stringasql = "SELECT count(*) FROM Fornitori WHERE ID=" & CLIENTE(ComboBox1.SelectedIndex) & ""
+        stringasql = "SELECT count(*) FROM Fornitori WHERE ID=" & CLIENTE(ComboBox8.SelectedIndex) & ""
         objcommand2 = New OleDbCommand(stringasql, objConnection)
         myreader1 = objcommand2.ExecuteReader
         myreader1.Read()
         If myreader1(0) = 1 Then
-            stringasql = "SELECT * FROM Fornitori WHERE ID=" & CLIENTE(ComboBox1.SelectedIndex) & ""
+            stringasql = "SELECT * FROM Fornitori WHERE ID=" & CLIENTE(ComboBox8.SelectedIndex) & ""
             objcommand1 = New OleDbCommand(stringasql, objConnection)
             myreader2 = objcommand1.ExecuteReader
             myreader2.Read()

@@ -41,7 +41,7 @@ Partial Public Class VisualPreventivo
         'riempimento dati del cliente
         stringaSql = "SELECT * FROM Anagrafica WHERE ID=?"
         cmdCliente = New OleDbCommand(stringaSql, objConnection)
-        cmdCliente.Parameters.AddWithValue("@ID", CLIENTE(ComboBox1.SelectedIndex))
+        cmdCliente.Parameters.AddWithValue("@ID", CLIENTE(ComboBox8.SelectedIndex))
         rdrCliente = cmdCliente.ExecuteReader
         ' Read's result is not checked, so with no matching row the field access throws and goes
         ' to errGestione.

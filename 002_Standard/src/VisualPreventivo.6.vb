@@ -107,14 +107,14 @@ Partial Public Class VisualPreventivo
         '_________________________________________
         '******* STAMPO LE GENERALITÀ DEL CLIENTE **
 
-        query = "SELECT count(*) FROM Anagrafica WHERE ID=" & CLIENTE(ComboBox1.SelectedIndex) & "" 'Conto quanti record ci sono
+        query = "SELECT count(*) FROM Anagrafica WHERE ID=" & CLIENTE(ComboBox8.SelectedIndex) & "" 'Conto quanti record ci sono
         comando3 = New OleDbCommand(query, objConnection)
         riga = comando3.ExecuteReader()
         riga.Read()
         ' Only an exact count of 1 reloads the customer from Anagrafica. With 0 the user is
         ' warned and the values shown on the form are written instead.
         If riga(0) = 1 Then
-            query = "SELECT * FROM Anagrafica WHERE ID=" & CLIENTE(ComboBox1.SelectedIndex) & "" 'Leggo i dati della tabella Anagrafica
+            query = "SELECT * FROM Anagrafica WHERE ID=" & CLIENTE(ComboBox8.SelectedIndex) & "" 'Leggo i dati della tabella Anagrafica
             comando4 = New OleDbCommand(query, objConnection) 'Creo il comando
             riga1 = comando4.ExecuteReader()
             riga1.Read()

@@ -47,9 +47,9 @@ Partial Public Class zDelOrdinazione
         Dim mySQLreader, mySQLreader2, mySQLreader3 As MySqlDataReader
         Dim StoFatturando As Integer
 
-        ' CLIENTE must hold supplier IDs in the same order as the ComboBox1 items; no selection
+        ' CLIENTE must hold supplier IDs in the same order as the ComboBox8 items; no selection
         ' (-1) raises an error that goes to Exception1.
-        sql = "SELECT * FROM Fornitori WHERE ID=" & CLIENTE(ComboBox1.SelectedIndex) & ""
+        sql = "SELECT * FROM Fornitori WHERE ID=" & CLIENTE(ComboBox8.SelectedIndex) & ""
         mySQLcommand = New MySqlCommand(sql, objConnectionbis)
         mySQLreader = mySQLcommand.ExecuteReader
         Call mySQLreader.Read()
@@ -66,7 +66,7 @@ Partial Public Class zDelOrdinazione
 
         TextBox8.Text = mySQLreader.Item(17).ToString 'aliquota
         TextBox9.Text = mySQLreader.Item(4).ToString 'partita iva
-        TextBox6.Text = CLIENTE(ComboBox1.SelectedIndex)
+        TextBox6.Text = CLIENTE(ComboBox8.SelectedIndex)
         TextBox22.Text = mySQLreader.Item(31).ToString ' codice fiscale
         ' Each reader is closed before the next command, since a MySQL connection allows only one
         ' open reader at a time.

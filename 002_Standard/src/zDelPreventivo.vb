@@ -308,7 +308,7 @@ Partial Public Class zDelPreventivo
         Dim strSQL = "SELECT * FROM Anagrafica WHERE ID=@ID"
         Dim rec As MySql.Data.MySqlClient.MySqlDataReader
         Dim comando As New MySql.Data.MySqlClient.MySqlCommand(strSQL, objConnectionbis)
-        comando.Parameters.AddWithValue("@ID", CLIENTE(ComboBox1.SelectedIndex))
+        comando.Parameters.AddWithValue("@ID", CLIENTE(ComboBox8.SelectedIndex))
         rec = comando.ExecuteReader()
         rec.Read()
 
@@ -322,7 +322,7 @@ Partial Public Class zDelPreventivo
         TextBox18.Text = rec(11).ToString
         TextBox8.Text = rec(17).ToString
         TextBox9.Text = rec(4).ToString
-        TextBox6.Text = CLIENTE(ComboBox1.SelectedIndex)
+        TextBox6.Text = CLIENTE(ComboBox8.SelectedIndex)
         TextBox22.Text = rec(31).ToString
         rec.Close()
 

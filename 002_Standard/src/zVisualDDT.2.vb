@@ -103,7 +103,7 @@ errore:
         End If
         ' Fields below are read by column position from SELECT *, so they depend on the column
         ' order of Fornitori.
-        testo = "SELECT * FROM Fornitori WHERE ID=" & CLIENTE(ComboBox1.SelectedIndex) & ""
+        testo = "SELECT * FROM Fornitori WHERE ID=" & CLIENTE(ComboBox8.SelectedIndex) & ""
         objCommand = New MySqlCommand(testo, objConnection)
         objReader = objCommand.ExecuteReader()
         objReader.Read()
@@ -120,7 +120,7 @@ errore:
         TextBox8.Text = objReader.Item(17).ToString
         TextBox9.Text = objReader.Item(4).ToString
 
-        TextBox6.Text = CLIENTE(ComboBox1.SelectedIndex)
+        TextBox6.Text = CLIENTE(ComboBox8.SelectedIndex)
         TextBox22.Text = objReader.Item(31).ToString
 
 

@@ -87,7 +87,7 @@ Partial Public Class zVisualDDT
         Dim objadapter2 As MySqlDataAdapter = objCommand2.ExecuteScalar()
         ' CLIENTE must stay parallel to ComboBox1's items. A SelectedIndex of -1 raises out of
         ' range. The ID is an Integer, so only digits go into the concatenated SQL.
-        sqlstring = "SELECT count(*) FROM Fornitori WHERE ID=" & CLIENTE(ComboBox1.SelectedIndex) & ""
+        sqlstring = "SELECT count(*) FROM Fornitori WHERE ID=" & CLIENTE(ComboBox8.SelectedIndex) & ""
         objCommand = New MySqlCommand(sqlstring, objConnection)
         Dim objReadere As MySqlDataReader
         objReadere = objCommand.ExecuteReader
@@ -95,7 +95,7 @@ Partial Public Class zVisualDDT
         ' Only exactly one matching supplier row takes the database copy. Zero rows fall through
         ' to the on-screen values below.
         If objReadere.Item(0) = 1 Then
-            sqlstring = "SELECT * FROM Fornitori WHERE ID=" & CLIENTE(ComboBox1.SelectedIndex) & ""
+            sqlstring = "SELECT * FROM Fornitori WHERE ID=" & CLIENTE(ComboBox8.SelectedIndex) & ""
             objCommand1 = New MySqlCommand(sqlstring, objConnection)
             objReader1 = objCommand1.ExecuteReader
             objReader1.Read()

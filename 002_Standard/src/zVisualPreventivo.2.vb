@@ -37,7 +37,7 @@ Partial Public Class zVisualPreventivo
         Dim objReader As MySqlDataReader
         ' The combo's selected index picks the ID from CLIENTE; index -1 or no matching row raises
         ' an error handled at Canc1.
-        strsql = "SELECT * FROM Anagrafica WHERE ID=" & CLIENTE(ComboBox1.SelectedIndex) & ""
+        strsql = "SELECT * FROM Anagrafica WHERE ID=" & CLIENTE(ComboBox8.SelectedIndex) & ""
         objCommand = New MySqlCommand(strsql, objConnection)
         objReader = objCommand.ExecuteReader
         objReader.Read()

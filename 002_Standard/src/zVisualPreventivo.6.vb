@@ -172,7 +172,7 @@ Partial Public Class zVisualPreventivo
         mysqldataadapter6 = myCmd5.ExecuteScalar()
 
         'fatturazione SE ESISTE
-        mySQLcomando11 = "SELECT count(*) FROM Anagrafica WHERE ID=" & CLIENTE(ComboBox1.SelectedIndex) & ""
+        mySQLcomando11 = "SELECT count(*) FROM Anagrafica WHERE ID=" & CLIENTE(ComboBox8.SelectedIndex) & ""
         ' The count decides whether the customer can be recopied from Anagrafica or must come from
         ' the fields on screen.
         myCmd11 = New MySqlCommand(mySQLcomando11, objConnection)
@@ -184,7 +184,7 @@ Partial Public Class zVisualPreventivo
         ' on-screen data below.
         If NUMCLIENTI = 1 Then
 
-            mySQLcomando11 = "SELECT * FROM Anagrafica WHERE ID=" & CLIENTE(ComboBox1.SelectedIndex) & ""
+            mySQLcomando11 = "SELECT * FROM Anagrafica WHERE ID=" & CLIENTE(ComboBox8.SelectedIndex) & ""
             myCmd11 = New MySqlCommand(mySQLcomando11, objConnection)
             objRead = myCmd11.ExecuteReader()
             objRead.Read()
