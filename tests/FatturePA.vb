@@ -23,13 +23,22 @@ Public Class FatturePA
         Try
             Dim fpa As Form = ComponiESalva(principale, "FatturePA", AddressOf Sezioni)
             Clicca(fpa, "Button52") ' GENERA FILE <XML>, in the folder the dialog proposes
+            ' The seller's header kept (Salva), emptied (Svuota) and brought back (Carica).
+            Dim intestazione As Func(Of String) = Function() String.Join("|", {"TextBox13", "TextBox11", "TextBox23", "TextBox26", "ComboBox3", "TextBox37"}.Select(Function(n) Casella(fpa, n).Text))
+            Dim salvata As String = intestazione()
+            Clicca(fpa, "Button24")
+            Clicca(fpa, "Button26")
+            Assert.AreEqual("|||||", intestazione())
+            Clicca(fpa, "Button25")
+            Assert.AreEqual(salvata, intestazione())
             visti = messaggi.ToArray()
         Finally
             dialoghi.Stop()
             Esci(principale)
         End Try
 
-        Assert.AreEqual({"Dati Inseriti.", "Dati Inseriti.", "Dati Inseriti.", "Dati Inseriti.", "Dati Inseriti.", "Dati Inseriti.", "Salvare il documento N°:1, Anno:" & Date.Today.Year & "?", "File IT01234567890_00001.xml Generato."}, visti)
+        Assert.AreEqual({"Dati Inseriti.", "Dati Inseriti.", "Dati Inseriti.", "Dati Inseriti.", "Dati Inseriti.", "Dati Inseriti.", "Salvare il documento N°:1, Anno:" & Date.Today.Year & "?", "File IT01234567890_00001.xml Generato.", "Dati Salvati.", "Dati Caricati."}, visti)
+        Assert.AreEqual("1|Ottica Aurora Srl|SI", Sqlite("Database.mdb", "SELECT ID,DenominazioneCP,PGCP FROM FtPAIntestazioneCP"))
         ' The document, its e-invoice (the composer issues it as invoice 2 of the year) and its file.
         Assert.AreEqual("1|" & Date.Today.Year, Sqlite("Database.mdb", "SELECT Numero,Anno FROM DocFtPA"))
         Assert.AreEqual("2|IT_01234567890_00001.xml|SI", Sqlite("Database.mdb", "SELECT Numero,NomeFile,Generata FROM FattureElettroniche"))
@@ -114,12 +123,18 @@ Public Class FatturePA
             Clicca(fpa, "Button91") ' zip
             Assert.AreEqual(0, messaggi.Count, String.Join(" / ", messaggi))
             Assert.IsTrue(CType(Casella(fpa, "CheckBox65"), CheckBox).Checked, "Zippato")
+            ' Signed, stamped and archived elsewhere, the PdA's archiving is then undone.
+            Sqlite("Database.mdb", "UPDATE PdA SET Firmato='SI',Marcato='SI',Archiviato='SI',NomeArchivio='Disco 1';")
+            Seleziona(fpa, "DataGridView24", 0)
+            Clicca(fpa, "Button93")
+            Assert.AreEqual(0, messaggi.Count, String.Join(" / ", messaggi))
+            Assert.IsFalse(CType(Casella(fpa, "CheckBox68"), CheckBox).Checked, "Archiviato")
         Finally
             dialoghi.Stop()
             Esci(principale)
         End Try
 
-        Assert.AreEqual("PdA2026|PdA2026.zip", Sqlite("Database.mdb", "SELECT IDPdA,Zippato FROM PdA"))
+        Assert.AreEqual("PdA2026|PdA2026.zip|SI|NO|", Sqlite("Database.mdb", "SELECT IDPdA,Zippato,Marcato,Archiviato,NomeArchivio FROM PdA"))
         Assert.AreEqual("PdA2026|IT01234567890_00001.xml.p7m", Sqlite("Database.mdb", "SELECT IDPdA,FileNome FROM FileGruppo"))
         Using zip As IO.Compression.ZipArchive = IO.Compression.ZipFile.OpenRead(Path.Combine(archivio, "PdA", "PdA2026ZIP", "PdA2026.zip"))
             Assert.AreEqual({"IT01234567890_00001.xml.p7m"}, zip.Entries.Select(Function(v) v.FullName).ToArray())

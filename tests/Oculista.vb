@@ -108,6 +108,146 @@ Public Class Oculista
         Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
     End Sub
 
+    ' The patient's card, opened from Anagrafica Pazienti (the Oculista menu shown as above): the
+    ' patient saved, two refractions saved and the second deleted with its prescription, a drug put in the formulary (Prontuario.mdb) and
+    ' prescribed with its dosage, the visit printed (StampaVisiteOculista).
+    <Test>
+    Public Sub SchedaPazienteRefrazioniFarmacoEStampaVisita()
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Accedi(messaggi)
+        Dim pdf As String()
+        Try
+            Sqlite("Database.mdb", "INSERT INTO Anagrafica (RagioneSociale,Cognome,Nome,DataNascita) VALUES ('','Rossi','Maria','1970-05-01 00:00:00')")
+            Dim scheda As Form = ApriScheda(principale)
+            messaggi.Clear()
+            Scrivi(scheda, "TextBox3", "Firenze", "TextBox6", "333123")
+            Premi(scheda, "Button2")
+            ' Two refractions, each a new screen (Nuova) saved (Salva Nuova).
+            For Each sfera As String In {"-1.25", "-1.50"}
+                Premi(scheda, "Button3")
+                Scrivi(scheda, "TextBoxRef_Sfera_CorrettoPL_OD", sfera)
+                Premi(scheda, "Button4")
+            Next
+            ' The refraction shown (the second) deleted, then the newest prescription (the one saved with it).
+            Premi(scheda, "Button35")
+            CType(Casella(scheda, "ComboBoxConclusioni"), ComboBox).SelectedIndex = 0
+            Premi(scheda, "Button70")
+            ' A drug put in the formulary, chosen and prescribed: 2 drops 3 times a day for 7 days.
+            Scrivi(scheda, "TextBoxProntuario", "Collirio Alfa")
+            Premi(scheda, "Button100")
+            Dim prontuario As ComboBox = Casella(scheda, "ComboBoxProntuario")
+            prontuario.SelectedItem = "Collirio Alfa"
+            CType(Casella(scheda, "CheckBoxOcchioPrescrizione"), CheckBox).Checked = True
+            CType(Casella(scheda, "NumericUpDownGocce"), NumericUpDown).Value = 2
+            CType(Casella(scheda, "NumericUpDownVolte"), NumericUpDown).Value = 3
+            CType(Casella(scheda, "NumericUpDownGiorni"), NumericUpDown).Value = 7
+            Premi(scheda, "Button91")
+            Premi(scheda, "Button73")
+            Premi(scheda, "Button101")
+            Dim stampa As Form = Modulo("StampaVisiteOculista")
+            Attendi(Function() stampa.Visible)
+            CType(Casella(stampa, "CheckBox1"), CheckBox).Checked = True
+            pdf = StampaPdf(Sub() Premi(stampa, "Button1"))
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual(1, pdf.Length)
+        Assert.AreEqual("Rossi|Maria|Firenze|333123", Sqlite("Database.mdb", "SELECT Cognome,Nome,DomCitta,Cell1 FROM Anagrafica"))
+        Assert.AreEqual("-1.25", Sqlite("Database.mdb", "SELECT Ref_Sfera_L_OD FROM OC_Refrazione"))
+        Assert.AreEqual("1|1" & vbLf & "3|0", Sqlite("Database.mdb", "SELECT ID,IDRefrazione FROM OC_Prescrizione ORDER BY ID"))
+        Assert.AreEqual("Collirio Alfa", Sqlite("Prontuario.mdb", "SELECT Farmaco FROM Farmaci"))
+        StringAssert.Contains("R: Collirio Alfa" & vbCrLf & "S: 2 gocce 3 volte al dì per 7 giorni.", Sqlite("Database.mdb", "SELECT Prescrizione_farmaci FROM OC_Prescrizione WHERE IDRefrazione=0"))
+        Assert.AreEqual({"I dati del Paziente sono stati modificati.", "Scheda Refrazione pronta.", "Refrazione Salvata.", "Scheda Refrazione pronta.", "Refrazione Salvata.", "Refrazione Eliminata.", "Prescrizione Eliminata.", "Farmaco inserito.", "Prescrizione Salvata."},
+                        messaggi.Where(Function(m) Not m.Contains("?")).ToArray())
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+    End Sub
+
+    ' The card's attachments: a picture chosen from a file, stored in the database with its
+    ' description, shown again from the list and saved to a file in a folder chosen.
+    <Test>
+    Public Sub SchedaPazienteAllegatoInseritoMostratoESalvato()
+        Dim cartella As String = Path.Combine(Application.StartupPath, "Allegati")
+        If Directory.Exists(cartella) Then Directory.Delete(cartella, True)
+        Directory.CreateDirectory(cartella)
+        Dim immagine As String = Path.Combine(cartella, "fondo.png")
+        Using b As New Drawing.Bitmap(40, 30)
+            b.SetPixel(1, 1, Drawing.Color.Red)
+            b.Save(immagine, Drawing.Imaging.ImageFormat.Png)
+        End Using
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Accedi(messaggi)
+        Try
+            Sqlite("Database.mdb", "INSERT INTO Anagrafica (RagioneSociale,Cognome,Nome,DataNascita) VALUES ('','Rossi','Maria','1970-05-01 00:00:00')")
+            Dim scheda As Form = ApriScheda(principale)
+            messaggi.Clear()
+            ConDialoghi(Sub() Premi(scheda, "Button74"), immagine)
+            Attendi(Function() CType(Casella(scheda, "PictureBoxINSAllegato"), PictureBox).Image IsNot Nothing)
+            Scrivi(scheda, "TextBoxINSDescrizioneAllegato", "Fondo oculare")
+            Premi(scheda, "Button75")
+            Dim griglia As DataGridView = Casella(scheda, "DataGridViewAllegati")
+            griglia.CurrentCell = griglia.Item(1, 0)
+            scheda.GetType().GetMethod("DataGridViewAllegati_CellDoubleClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(scheda, New Object() {griglia, New DataGridViewCellEventArgs(1, 0)})
+            Assert.AreEqual("Fondo oculare", Casella(scheda, "TextBoxAllegato").Text)
+            CType(Casella(scheda, "FolderBrowserDialog1"), FolderBrowserDialog).SelectedPath = cartella
+            ConDialoghi(Sub() Premi(scheda, "Button120"))
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual("Fondo oculare|" & New FileInfo(immagine).Length, Sqlite("Database.mdb", "SELECT Descrizione,length(Allegato) FROM OC_Allegati WHERE IDCliente=(SELECT ID FROM Anagrafica)"))
+        Using salvata As New Drawing.Bitmap(Path.Combine(cartella, "Fondo oculare.jpg"))
+            Assert.AreEqual(40, salvata.Width)
+        End Using
+        Assert.AreEqual({"Allegato inserito.", "File Fondo oculare.jpg salvato."}, messaggi.Where(Function(m) Not m.Contains("?")).ToArray())
+    End Sub
+
+    ' The card's pathologies: a new one saved with the right cornea among its fields, the text of
+    ' that field saved, then the pathology applied on the objective exam fills the right cornea
+    ' only (Applica).
+    <Test>
+    Public Sub SchedaPazientePatologiaSalvataEApplicataAllEsameObiettivo()
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Accedi(messaggi)
+        Try
+            Sqlite("Database.mdb", "INSERT INTO Anagrafica (RagioneSociale,Cognome,Nome,DataNascita) VALUES ('','Rossi','Maria','1970-05-01 00:00:00')")
+            Dim scheda As Form = ApriScheda(principale)
+            messaggi.Clear()
+            Premi(scheda, "Button84")
+            Scrivi(scheda, "TextBoxPatologiaNome", "Cheratocono")
+            CType(Casella(scheda, "CheckBoxCornea_OD"), CheckBox).Checked = True
+            Premi(scheda, "Button96")
+            ' The pathology loaded from the list by a double click, the right cornea's text saved.
+            Dim griglia As DataGridView = Casella(scheda, "DataGridViewPatologie")
+            griglia.CurrentCell = griglia.Item(1, 0)
+            scheda.GetType().GetMethod("DataGridViewPatologie_CellDoubleClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(scheda, New Object() {griglia, New DataGridViewCellEventArgs(1, 0)})
+            CType(Casella(scheda, "ComboBoxCampoPatologia"), ComboBox).SelectedItem = "Cornea_OD"
+            Scrivi(scheda, "TextBoxPatologie", "Cono corneale iniziale")
+            Premi(scheda, "Button92")
+            Scrivi(scheda, "TextBoxCornea_OS", "Trasparente")
+            CType(Casella(scheda, "ComboBoxPatologiaEO"), ComboBox).SelectedItem = "Cheratocono"
+            Premi(scheda, "Button103")
+            Assert.AreEqual("Cono corneale iniziale|Trasparente|", Casella(scheda, "TextBoxCornea_OD").Text & "|" & Casella(scheda, "TextBoxCornea_OS").Text & "|" & Casella(scheda, "TextBoxIride_OD").Text)
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual("Cheratocono|S|Cono corneale iniziale", Sqlite("Database.mdb", "SELECT Descrizione,Campo_Cornea_OD_CK,Testo_Cornea_OD FROM OC_Patologie"))
+    End Sub
+
+    ' The Oculista menu shown at the next start (option MenuOculista "Entrambe"), Anagrafica
+    ' Pazienti opened from it and the first patient's card opened by a double click.
+    Private Shared Function ApriScheda(ByRef principale As Form) As Form
+        Sqlite("Database.mdb", "UPDATE TORVALIOOpzioni SET Stato1='Entrambe' WHERE Descrizione='MenuOculista'")
+        principale = Riavvia(principale)
+        Programma.Premi(principale, "AnagraficaToolStripMenuItem")
+        Dim registro As Form = Modulo("AnagraficaOculista")
+        Attendi(Function() registro.Visible)
+        Dim griglia As DataGridView = Casella(registro, "DataGridView1")
+        griglia.CurrentCell = griglia.Item(2, 0)
+        registro.GetType().GetMethod("DataGridView1_CellDoubleClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(registro, New Object() {griglia, New DataGridViewCellEventArgs(2, 0)})
+        Dim scheda As Form = Modulo("SchedaPaziente")
+        Attendi(Function() scheda.Visible)
+        Return scheda
+    End Function
+
     ' The program closed and started again as its user does (the one active user is logged in by
     ' itself), its message boxes answered as Accedi answers them: a question Yes.
     Private Shared Function Riavvia(ByVal principale As Form) As Form
@@ -192,9 +332,15 @@ Public Class Oculista
         Next
     End Sub
 
-    ' A button of the form pressed, as its user presses it.
+    ' A button of the form pressed, as its user presses it: the tab pages that hold it chosen first.
     Private Shared Sub Premi(ByVal form As Form, ByVal pulsante As String)
-        CType(Casella(form, pulsante), Button).PerformClick()
+        Dim pulsanteForm As Button = Casella(form, pulsante)
+        Dim c As Control = pulsanteForm
+        Do While c IsNot Nothing
+            If TypeOf c Is TabPage Then CType(c.Parent, TabControl).SelectedTab = c
+            c = c.Parent
+        Loop
+        pulsanteForm.PerformClick()
     End Sub
 
 End Class
