@@ -78,6 +78,67 @@ Public Class Clienti
     End Sub
 
     <Test>
+    Public Sub AnagraficaClientiCercaPerPagamentiCompleannoNoteAnnoELenti()
+        Ricerche(False)
+    End Sub
+
+    <Test>
+    Public Sub AnagraficaClientiSuMySqlCercaPerPagamentiCompleannoENote()
+        Ricerche(True)
+    End Sub
+
+    ' The register's other searches: the clients with a deposit due, those born on a day, those
+    ' whose visits' notes hold a text (Ricerca PLUS); on the Access file also by birth year and by
+    ' a detail of their right lenses.
+    Private Shared Sub Ricerche(ByVal remota As Boolean)
+        Dim z As String = If(remota, "z", "")
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Accedi(messaggi)
+        Try
+            If remota Then PassaAMySql(principale)
+            Archivio(remota, "INSERT INTO Anagrafica (RagioneSociale,Cognome,Nome,DataNascita) VALUES ('','Rossi','Maria','1970-05-20 00:00:00'),('','Bianchi','Luca','1980-01-01 00:00:00')")
+            Archivio(remota, "INSERT INTO Scadenzario (Data,Campo2,Fatto,Cliente) SELECT '2026-01-10 00:00:00','Acconto','N',ID FROM Anagrafica WHERE Cognome='Rossi'")
+            Archivio(remota, "INSERT INTO Visite (Cliente,Data,Note1) SELECT ID,'2026-01-10 00:00:00','sospetto glaucoma' FROM Anagrafica WHERE Cognome='Bianchi'")
+            ' Rossi's glasses, with a progressive right lens.
+            Archivio(remota, "INSERT INTO Occhiali (Cliente,Data) SELECT ID,'2026-01-10 00:00:00' FROM Anagrafica WHERE Cognome='Rossi'")
+            Archivio(remota, "INSERT INTO LentiOcchialiDX (Occhiale) SELECT ID FROM Occhiali")
+            Archivio(remota, "INSERT INTO DettaglioLenteDX (Lente,TipoLente) SELECT ID,'Progressiva' FROM LentiOcchialiDX")
+            Programma.Premi(principale, "ClientiToolStripMenuItem1")
+            Dim registro As Form = Modulo(z & "AnagraficaClienti")
+            Attendi(Function() registro.Visible)
+            Dim griglia As DataGridView = Casella(registro, "DataGridView1")
+            Dim trovati As Func(Of String) = Function() String.Join(",", griglia.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells(2).Value))
+            CType(Casella(registro, "RadioButton5"), RadioButton).Checked = True ' Acconti
+            Premi(registro, "Button6")
+            Assert.AreEqual("Rossi", trovati(), "deposits")
+            ' A day past the 12th: the Access search reads a birth date whose day and month can be
+            ' swapped as the start's birthday notice does (Principale.compleanni).
+            CType(Casella(registro, "DateTimePicker1"), DateTimePicker).Value = New Date(2026, 5, 20)
+            Premi(registro, "Button7")
+            Assert.AreEqual("Rossi", trovati(), "birthday")
+            CType(Casella(registro, "RadioButton11"), RadioButton).Checked = True ' Visite
+            Scrivi(registro, "TextBox2", "glauc")
+            Premi(registro, "Button10")
+            Assert.AreEqual("Bianchi", trovati(), "visits' notes")
+            If Not remota Then
+                CType(Casella(registro, "NumericUpDown2"), NumericUpDown).Value = 1985
+                CType(Casella(registro, "NumericUpDown1"), NumericUpDown).Value = 1975
+                Premi(registro, "Button18")
+                Assert.AreEqual("Bianchi", trovati(), "birth year")
+                CType(Casella(registro, "RadioButton23"), RadioButton).Checked = True ' Lenti
+                CType(Casella(registro, "ComboBox1"), ComboBox).SelectedItem = "DX"
+                CType(Casella(registro, "ComboBox2"), ComboBox).SelectedItem = "Tipo Lente"
+                CType(Casella(registro, "ComboBox3"), ComboBox).SelectedItem = "Progressiva"
+                Premi(registro, "Button10")
+                Assert.AreEqual("Rossi", trovati(), "lens detail")
+            End If
+        Finally
+            Esci(principale)
+        End Try
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+    End Sub
+
+    <Test>
     Public Sub SchedaClienteSalvaDatiVisiteLACOcchialiEDettagli()
         SchedaDati(False)
     End Sub
