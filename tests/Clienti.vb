@@ -61,11 +61,11 @@ Public Class Clienti
             registro = Modulo(z & "AnagraficaClienti")
             Attendi(Function() registro.Visible)
             Cerca(registro, "Ros")
-            ' The z register's two prints: the privacy form and the instructions for the frame.
-            If remota Then StampaInPDF(Sub()
-                                           Premi(registro, "Button25")
-                                           Premi(registro, "Button8")
-                                       End Sub, 2)
+            ' The register's two prints: the privacy form and the instructions for the frame.
+            StampaInPDF(Sub()
+                            Premi(registro, "Button25")
+                            Premi(registro, "Button8")
+                        End Sub, 2)
             ' Delete, answered Yes: the client and the client's fidelity card go.
             Premi(registro, "Button3")
         Finally
