@@ -225,6 +225,79 @@ Public Class Clienti
     End Sub
 
     <Test>
+    Public Sub SchedaClienteAddLenteSXEliminazioniEFattura()
+        SchedaModifiche(False)
+    End Sub
+
+    <Test>
+    Public Sub SchedaClienteSuMySqlAddLenteSXEliminazioniEFattura()
+        SchedaModifiche(True)
+    End Sub
+
+    ' The client card's other work: the near sight from the ADD, the left lens and its details, a
+    ' contact lens card modified; lens, glasses and contact lens card deleted; the invoice.
+    Private Shared Sub SchedaModifiche(ByVal remota As Boolean)
+        Dim z As String = If(remota, "z", "")
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Accedi(messaggi)
+        Try
+            If remota Then PassaAMySql(principale)
+            Archivio(remota, "INSERT INTO Anagrafica (RagioneSociale,Cognome,Nome,DataNascita) VALUES ('','Rossi','Maria','1970-05-01 00:00:00')")
+            ' The shop's data and a payment, which the invoice needs.
+            Archivio(remota, "INSERT INTO DatiFatture (ID,Nome,Via,N,CAP,Citta,Stato,Piva,CF,Reg,Logo) VALUES (0,'Ottica Sole','Via Roma','1','50100','Firenze','Italia','01234567890','','','')")
+            Archivio(remota, "INSERT INTO Pagamento (Nome) VALUES ('Contanti')")
+            Dim scheda As Form = ApriScheda(principale, remota)
+            ' A new visit: APPLICA ADD (answered Yes) gives the near sphere from the far one.
+            Premi(scheda, "Button11")
+            CType(Casella(scheda, "DataGridView1"), DataGridView).Item(0, 0).Value = "-1,25"
+            Scrivi(scheda, "TextBox38", "2,00")
+            Premi(scheda, "Button50")
+            Premi(scheda, "Button3")
+            Assert.AreEqual("0,75", Archivio(remota, "SELECT SferaDV FROM Visite").TrimStart("+"c))
+            ' Glasses with a right and a left lens; the left lens's details saved from their form.
+            Premi(scheda, "Button12")
+            Scrivi(scheda, "TextBox12", "Classic")
+            Premi(scheda, "Button13")
+            Premi(scheda, "Button15")
+            Premi(scheda, "Button17")
+            Premi(scheda, "Button20")
+            Scrivi(scheda, "TextBox32", "Monofocale")
+            Premi(scheda, "Button24")
+            Assert.AreEqual("Monofocale", Archivio(remota, "SELECT Note1 FROM LentiOcchialiSX"))
+            Premi(scheda, "Button28")
+            Dim lente As Form = Modulo(z & "DettagliLenteDS")
+            Scrivi(lente, "TextBox3", "Monofocale", "TextBox4", "Hoya")
+            Premi(lente, "Button2")
+            lente.Close()
+            Assert.AreEqual("Monofocale|Hoya", Archivio(remota, "SELECT TipoLente,Fornitore FROM DettaglioLenteSX WHERE Lente=(SELECT ID FROM LentiOcchialiSX)"))
+            ' The right lens deleted, then the glasses (answered Yes).
+            Premi(scheda, "Button48")
+            Assert.AreEqual("0|1", Archivio(remota, "SELECT (SELECT count(*) FROM LentiOcchialiDX),(SELECT count(*) FROM Occhiali)"))
+            Premi(scheda, "Button14")
+            Assert.AreEqual("0", Archivio(remota, "SELECT count(*) FROM Occhiali"))
+            ' A contact lens card saved, modified with SALVA LAC, and deleted.
+            Premi(scheda, "Button7")
+            Scrivi(scheda, "TextBox72", "Lentix")
+            Premi(scheda, "Button32")
+            Scrivi(scheda, "TextBox72", "Acuvue")
+            Premi(scheda, "Button6")
+            Assert.AreEqual("Acuvue", Archivio(remota, "SELECT ProduttoreD FROM LentineScheda"))
+            Premi(scheda, "Button35")
+            Assert.AreEqual("0", Archivio(remota, "SELECT count(*) FROM LentineScheda"))
+            ' FATTURA opens the invoice on the card's client; the button is enabled only with the
+            ' invoices module (Principale.TextBox7), so the form is opened as its handler opens it,
+            ' behind that check.
+            Assert.IsFalse(Casella(scheda, "Button38").Enabled)
+            CType(principale, Form).Controls.Find("FattureINS", True).Single().Text = "SchedaCliente"
+            Dim fattura As Form = Apri(z & "InsFattura")
+            Assert.AreEqual("Rossi Maria " & Archivio(remota, "SELECT ID FROM Anagrafica"), Casella(fattura, "TextBox19").Text & " " & Casella(fattura, "TextBox21").Text & " " & Casella(fattura, "TextBox6").Text)
+        Finally
+            Esci(principale)
+        End Try
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+    End Sub
+
+    <Test>
     Public Sub SchedaClienteStampaVisitaSchedaConformitaPrivacyELettera()
         SchedaStampe(False)
     End Sub

@@ -16,7 +16,7 @@ Partial Public Class zInsFattura
 
         Sql = "SELECT * FROM Anagrafica WHERE ID=@ID"
         objCommand = New MySqlCommand(Sql, objConnection)
-        objCommand.Parameters.AddWithValue("@ID", SchedaCliente.TextBox35.Text)
+        objCommand.Parameters.AddWithValue("@ID", zSchedaCliente.TextBox35.Text)
         objReader = objCommand.ExecuteReader
 
         ' The result of Read() is not checked, so if no customer has this ID the column reads
@@ -35,7 +35,7 @@ Partial Public Class zInsFattura
         TextBox18.Text = objReader(11).ToString
         TextBox8.Text = objReader(17).ToString
         TextBox9.Text = objReader(4).ToString
-        TextBox6.Text = SchedaCliente.TextBox35.Text ' ID cliente
+        TextBox6.Text = zSchedaCliente.TextBox35.Text ' ID cliente
         TextBox22.Text = objReader(31).ToString
         objReader.Close()
 
@@ -69,7 +69,7 @@ Partial Public Class zInsFattura
         ' Each checked box adds one row, so invoice rows follow this order: frame, right lens,
         ' left lens, then the LACDX, LACSX and Liquido rows. Totals and decimals are recalculated
         ' after every row, and Button10 is hidden once any row is added.
-        If SchedaCliente.CheckBox14.Checked = True Then
+        If zSchedaCliente.CheckBox14.Checked = True Then
             ' Button6 is enabled only when Button3 is enabled and ComboBox4 has text.
             If Button3.Enabled = True And ComboBox4.Text <> "" Then
                 Button6.Enabled = True
@@ -81,7 +81,7 @@ Partial Public Class zInsFattura
             Button10.Visible = False
         End If
 
-        If SchedaCliente.CheckBox15.Checked = True Then
+        If zSchedaCliente.CheckBox15.Checked = True Then
             If Button3.Enabled = True And ComboBox4.Text <> "" Then
                 Button6.Enabled = True
             Else : Button6.Enabled = False
@@ -92,7 +92,7 @@ Partial Public Class zInsFattura
             Button10.Visible = False
         End If
 
-        If SchedaCliente.CheckBox16.Checked = True Then
+        If zSchedaCliente.CheckBox16.Checked = True Then
             If Button3.Enabled = True And ComboBox4.Text <> "" Then
                 Button6.Enabled = True
             Else : Button6.Enabled = False
@@ -103,7 +103,7 @@ Partial Public Class zInsFattura
             Button10.Visible = False
         End If
 
-        If SchedaCliente.CheckBox17.Checked = True Then
+        If zSchedaCliente.CheckBox17.Checked = True Then
             If Button3.Enabled = True And ComboBox4.Text <> "" Then
                 Button6.Enabled = True
             Else : Button6.Enabled = False
@@ -114,7 +114,7 @@ Partial Public Class zInsFattura
             Button10.Visible = False
         End If
 
-        If SchedaCliente.CheckBox18.Checked = True Then
+        If zSchedaCliente.CheckBox18.Checked = True Then
             If Button3.Enabled = True And ComboBox4.Text <> "" Then
                 Button6.Enabled = True
             Else : Button6.Enabled = False
@@ -125,7 +125,7 @@ Partial Public Class zInsFattura
             Button10.Visible = False
         End If
 
-        If SchedaCliente.CheckBox19.Checked = True Then
+        If zSchedaCliente.CheckBox19.Checked = True Then
             If Button3.Enabled = True And ComboBox4.Text <> "" Then
                 Button6.Enabled = True
             Else : Button6.Enabled = False
@@ -212,7 +212,7 @@ MyErrorHandler:
         DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(6).Value = zSchedaCliente.ComboBox7.Text
         ' Each row inserter overwrites ComboBox3, so it ends up showing the VAT of the last row
         ' added.
-        ComboBox3.Text = SchedaCliente.ComboBox7.Text
+        ComboBox3.Text = zSchedaCliente.ComboBox7.Text
         ' The discount is stored as text with a comma decimal; the arithmetic below converts it
         ' using the current culture.
         DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value = "0,00"
@@ -352,7 +352,7 @@ MyErrorHandler:
         DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(4).Value = PrezzoFinale
         DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(9).Value = PrezzoFinaleIvato
         DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(6).Value = zSchedaCliente.ComboBox8.Text
-        ComboBox3.Text = SchedaCliente.ComboBox8.Text
+        ComboBox3.Text = zSchedaCliente.ComboBox8.Text
 
         DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value = "0,00"
         DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(5).Value = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(1).Value * DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(4).Value
