@@ -284,6 +284,33 @@ Public Class Clienti
             Assert.AreEqual("Acuvue", Archivio(remota, "SELECT ProduttoreD FROM LentineScheda"))
             Premi(scheda, "Button35")
             Assert.AreEqual("0", Archivio(remota, "SELECT count(*) FROM LentineScheda"))
+            ' IMMAGINI CLIENTE: a picture added from its file, described, saved and deleted; the
+            ' pictures stay in the Access file, under the card's client.
+            Premi(scheda, "Button9")
+            Dim immagini As Form = Modulo("ImmaginiCliente")
+            Attendi(Function() immagini.Visible)
+            Dim foto As String = Path.Combine(Path.GetTempPath(), "occhio.png")
+            Using immagine As New Bitmap(8, 8)
+                immagine.Save(foto, Drawing.Imaging.ImageFormat.Png)
+            End Using
+            CType(Casella(immagini, "OpenFileDialog1"), OpenFileDialog).FileName = foto
+            ConDialoghi(Sub() Premi(immagini, "Button1"))
+            Dim foto2 As String = Sqlite("Database.mdb", "SELECT Percorso FROM ImmaginiCliente WHERE IDcliente=" & Archivio(remota, "SELECT ID FROM Anagrafica"))
+            Assert.IsTrue(File.Exists(foto2.Replace("\", "/")), foto2)
+            Dim foto3 As DataGridView = Casella(immagini, "DataGridView1")
+            Dim clic As Action = Sub()
+                                     foto3.CurrentCell = foto3.Item(1, 0)
+                                     immagini.GetType().GetMethod("DataGridView1_CellClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(immagini, New Object() {foto3, New DataGridViewCellEventArgs(1, 0)})
+                                 End Sub
+            clic()
+            Scrivi(immagini, "TextBox3", "Occhio destro")
+            Premi(immagini, "Button2")
+            Assert.AreEqual("Occhio destro", Sqlite("Database.mdb", "SELECT Descrizione FROM ImmaginiCliente"))
+            clic()
+            Premi(immagini, "Button3")
+            Assert.AreEqual("0", Sqlite("Database.mdb", "SELECT count(*) FROM ImmaginiCliente"))
+            Assert.IsFalse(File.Exists(foto2.Replace("\", "/")))
+            immagini.Close()
             ' FATTURA opens the invoice on the card's client; the button is enabled only with the
             ' invoices module (Principale.TextBox7), so the form is opened as its handler opens it,
             ' behind that check.

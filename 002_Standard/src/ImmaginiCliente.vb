@@ -5,6 +5,8 @@ Public Class ImmaginiCliente
     ''' </summary>
     Dim objConnection As New System.Data.OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Principale.TextBox5.Text & ";Persist Security Info=False")
     Dim ID As String
+    ' The client card that opened the form (zSchedaCliente on the MySQL server).
+    Private ReadOnly SchedaCliente As SchedaCliente = Global.Standard.SchedaCliente.Aperta
     Private Sub ImmaginiCliente_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
     End Sub
