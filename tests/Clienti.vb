@@ -311,6 +311,32 @@ Public Class Clienti
             Assert.AreEqual("0", Sqlite("Database.mdb", "SELECT count(*) FROM ImmaginiCliente"))
             Assert.IsFalse(File.Exists(foto2.Replace("\", "/")))
             immagini.Close()
+            ' DOCUMENTI E FIRMA: a signature drawn, its expiry confirmed, the document's front and
+            ' back loaded from their files; saved, then chosen in the list and deleted. They stay in
+            ' the Access file, under the card's client.
+            Premi(scheda, "Button54")
+            Dim firma As Form = Modulo("FirmaFacile")
+            Attendi(Function() firma.Visible)
+            Dim evento = Sub(nome As String, argomenti As EventArgs) firma.GetType().GetMethod(nome, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(firma, New Object() {firma, argomenti})
+            evento("PBX_MouseDown", New MouseEventArgs(MouseButtons.Left, 1, 20, 20, 0))
+            evento("PBX_MouseMove", New MouseEventArgs(MouseButtons.Left, 0, 200, 80, 0))
+            evento("PBX_MouseUp", New MouseEventArgs(MouseButtons.Left, 1, 200, 80, 0))
+            CType(Casella(firma, "CheckBox3"), CheckBox).Checked = True
+            For Each lato As String In {"1", "2"}
+                CType(Casella(firma, "OpenFileDialog" & lato), OpenFileDialog).FileName = foto
+                ConDialoghi(Sub() Premi(firma, "Button" & lato))
+                Dim anteprima As PictureBox = Casella(firma, If(lato = "1", "PictureBoxDocF", "PictureBoxDocR"))
+                Attendi(Function() anteprima.Image IsNot Nothing)
+            Next
+            Premi(firma, "Button4")
+            Assert.AreEqual(Archivio(remota, "SELECT ID FROM Anagrafica") & "|1", Sqlite("Database.mdb", "SELECT IDCliente,length(Firma)>0 AND length(DocF)>0 AND length(DocR)>0 FROM FirmaFacile"))
+            Dim documenti As DataGridView = Casella(firma, "DataGridView1")
+            Assert.AreEqual(1, documenti.RowCount)
+            documenti.CurrentCell = documenti.Item(0, 0)
+            evento("DataGridView1_CellContentDoubleClick", New DataGridViewCellEventArgs(0, 0))
+            Premi(firma, "Button5")
+            Assert.AreEqual("0", Sqlite("Database.mdb", "SELECT count(*) FROM FirmaFacile"))
+            firma.Close()
             ' FATTURA opens the invoice on the card's client; the button is enabled only with the
             ' invoices module (Principale.TextBox7), so the form is opened as its handler opens it,
             ' behind that check.
@@ -585,8 +611,8 @@ Public Class Clienti
     End Function
 
     ' azione run with its dialogs answered as a user answers them: a print preview printed and
-    ' closed with the preview's own buttons, a folder or file dialog confirmed (OK) on what the
-    ' test set in it.
+    ' closed with the preview's own buttons, a folder or file dialog confirmed (OK, Open) on what
+    ' the test set in it.
     Private Shared Sub ConDialoghi(ByVal azione As Action)
         Dim timer As New Timer With {.Interval = 100}
         AddHandler timer.Tick, Sub()
@@ -597,7 +623,14 @@ Public Class Clienti
                                            pulsanti("Stampa").PerformClick()
                                            pulsanti("Chiudi").PerformClick()
                                        ElseIf f.Modal AndAlso f.GetType().Assembly Is GetType(Form).Assembly AndAlso f.GetType().Name <> "MessageBoxForm" Then
-                                           f.DialogResult = DialogResult.OK
+                                           ' A file dialog with file types opens the file named in it with its
+                                           ' own Open button (Mono's answers Cancel to a bare OK).
+                                           Dim apri As Button = f.Controls.OfType(Of Button)().FirstOrDefault(Function(b) b.Text = "Open")
+                                           If apri IsNot Nothing AndAlso f.Controls.OfType(Of ComboBox)().First().Text <> "" Then
+                                               apri.PerformClick()
+                                           Else
+                                               f.DialogResult = DialogResult.OK
+                                           End If
                                        End If
                                    Next
                                End Sub

@@ -23,6 +23,8 @@ Public Class FirmaFacile
     Dim PY As Integer = 0
     Public WithEvents TCP00 As New WebClient
     Dim IDCliente As Integer = 0
+    ' The client card that opened the form (zSchedaCliente on the MySQL server).
+    Private ReadOnly SchedaCliente As SchedaCliente = Global.Standard.SchedaCliente.Aperta
     Dim FirmaOK As Boolean = False
     Dim DATAOK As Date = Date.Today
     Dim FIRMA As String = ""
@@ -266,7 +268,7 @@ Public Class FirmaFacile
     Function ConvertImgToBase64(Img As Image) As String
         ' Every conversion goes through the same imgtemp.jpg in the startup folder. Image.Save
         ' without a format does not choose the encoding from the .jpg extension.
-        Dim path As String = Application.StartupPath & "\imgtemp.jpg"
+        Dim path As String = IO.Path.Combine(Application.StartupPath, "imgtemp.jpg")
         If File.Exists(path) Then
             File.Delete(path)
         End If
