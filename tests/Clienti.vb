@@ -96,7 +96,7 @@ Public Class Clienti
         Dim principale As Form = Accedi(messaggi)
         Try
             If remota Then PassaAMySql(principale)
-            Archivio(remota, "INSERT INTO Anagrafica (RagioneSociale,Cognome,Nome,DataNascita) VALUES ('','Rossi','Maria','1970-05-20 00:00:00'),('','Bianchi','Luca','1980-01-01 00:00:00')")
+            Archivio(remota, "INSERT INTO Anagrafica (RagioneSociale,Cognome,Nome,DataNascita) VALUES ('','Rossi','Maria','1970-05-01 00:00:00'),('','Bianchi','Luca','1980-01-01 00:00:00')")
             Archivio(remota, "INSERT INTO Scadenzario (Data,Campo2,Fatto,Cliente) SELECT '2026-01-10 00:00:00','Acconto','N',ID FROM Anagrafica WHERE Cognome='Rossi'")
             Archivio(remota, "INSERT INTO Visite (Cliente,Data,Note1) SELECT ID,'2026-01-10 00:00:00','sospetto glaucoma' FROM Anagrafica WHERE Cognome='Bianchi'")
             ' Rossi's glasses, with a progressive right lens.
@@ -111,9 +111,7 @@ Public Class Clienti
             CType(Casella(registro, "RadioButton5"), RadioButton).Checked = True ' Acconti
             Premi(registro, "Button6")
             Assert.AreEqual("Rossi", trovati(), "deposits")
-            ' A day past the 12th: the Access search reads a birth date whose day and month can be
-            ' swapped as the start's birthday notice does (Principale.compleanni).
-            CType(Casella(registro, "DateTimePicker1"), DateTimePicker).Value = New Date(2026, 5, 20)
+            CType(Casella(registro, "DateTimePicker1"), DateTimePicker).Value = New Date(2026, 5, 1)
             Premi(registro, "Button7")
             Assert.AreEqual("Rossi", trovati(), "birthday")
             CType(Casella(registro, "RadioButton11"), RadioButton).Checked = True ' Visite
@@ -217,7 +215,7 @@ Public Class Clienti
         Finally
             Esci(principale)
         End Try
-        Assert.AreEqual("055123|333444555|1", Archivio(remota, "SELECT Tel2,Cell1,(SELECT count(*) FROM TessereFidelity WHERE IDCliente=Anagrafica.ID) FROM Anagrafica"))
+        Assert.AreEqual("055123|333444555|1970-05-01|1", Archivio(remota, "SELECT Tel2,Cell1,substr(DataNascita,1,10),(SELECT count(*) FROM TessereFidelity WHERE IDCliente=Anagrafica.ID) FROM Anagrafica"))
         Assert.AreEqual("Progressiva|Zeiss", Archivio(remota, "SELECT TipoLente,Fornitore FROM DettaglioLenteDX WHERE Lente=(SELECT ID FROM LentiOcchialiDX)"))
         Assert.AreEqual("1", Archivio(remota, "SELECT count(*) FROM DettaglioMontatura WHERE Occhiale=(SELECT ID FROM Occhiali)"))
         Assert.AreEqual("+0,50|4 D", Archivio(remota, "SELECT CampoA3,CampoA23 FROM Scheda21Punti WHERE CampoA1=(SELECT ID FROM Anagrafica)"))

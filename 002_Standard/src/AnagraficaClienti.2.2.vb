@@ -233,17 +233,10 @@ errore:
             For i = 0 To trov - 1
                 r1.Read()
                 dataN = r1(5)
-                Dim dat1 As String = dataN.Month.ToString & "/" & dataN.Day.ToString & "/" & dataN.Year.ToString
-                Dim dat22 As Date
-                If Date.TryParse(dat1, dat22) Then
-                    meseN = dataN.Month
-                    giornoN = dataN.Day
-                Else
-                    giornoN = dataN.Month
-                    meseN = dataN.Day
-                End If
+                meseN = dataN.Month
+                giornoN = dataN.Day
                 'Controlla il giorno e il mese di nascita con quello della data ricevuta
-                If dat.Month = giornoN And dat.Day = meseN Then
+                If dat.Month = meseN And dat.Day = giornoN Then
                     DataGridView1.Rows.Add(1)
                     DataGridView1.Rows(DataGridView1.RowCount - 1).Cells(0).Value = r1(0)
                     DataGridView1.Rows(DataGridView1.RowCount - 1).Cells(1).Value = r1(1).ToString

@@ -126,15 +126,8 @@ Partial Public Class SchedaCliente
         TextBox1.Text = objReader.Item(2).ToString
         TextBox2.Text = objReader.Item(3).ToString
         TextBox3.Text = objReader.Item(12).ToString
-        Dim dtpDataNascita As Date = CDate(objReader.Item(5))
-        Dim DataNascita As Date
-        ' Rebuilds the date as month/day/year text and parses it with the current culture. If
-        ' parsing fails, the date as read is kept.
-        If Date.TryParse(dtpDataNascita.Month & "/" & dtpDataNascita.Day & "/" & dtpDataNascita.Year, DataNascita) Then
-            DateTimePicker1.Value = DataNascita
-        Else
-            DateTimePicker1.Value = dtpDataNascita
-        End If
+        ' The birth date as stored: SALVA writes it back as a date.
+        DateTimePicker1.Value = CDate(objReader.Item(5))
         TextBox5.Text = objReader.Item(21).ToString
         TextBox6.Text = objReader.Item(24).ToString
         TextBox7.Text = objReader.Item(4).ToString
