@@ -61,11 +61,11 @@ Public Class Clienti
             registro = Modulo(z & "AnagraficaClienti")
             Attendi(Function() registro.Visible)
             Cerca(registro, "Ros")
-            ' The z register's two prints: the privacy form and the instructions for the frame.
-            If remota Then StampaInPDF(Sub()
-                                           Premi(registro, "Button25")
-                                           Premi(registro, "Button8")
-                                       End Sub, 2)
+            ' The register's two prints: the privacy form and the instructions for the frame.
+            StampaInPDF(Sub()
+                            Premi(registro, "Button25")
+                            Premi(registro, "Button8")
+                        End Sub, 2)
             ' Delete, answered Yes: the client and the client's fidelity card go.
             Premi(registro, "Button3")
         Finally
@@ -74,6 +74,65 @@ Public Class Clienti
         Assert.AreEqual("Bianchi", Archivio(remota, "SELECT Cognome FROM Anagrafica"))
         Assert.AreEqual("0", Archivio(remota, "SELECT count(*) FROM TessereFidelity"))
         Assert.AreEqual("3", Archivio(remota, "SELECT count(*) FROM Operazioni WHERE Testo='Inserito il Cliente:  Rossi Maria' OR Testo='Modificati i dati del Cliente:  Rossi Anna' OR Testo LIKE 'Eliminato il cliente  (Rossi Anna)%'"))
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+    End Sub
+
+    <Test>
+    Public Sub AnagraficaClientiCercaPerPagamentiCompleannoNoteAnnoELenti()
+        Ricerche(False)
+    End Sub
+
+    <Test>
+    Public Sub AnagraficaClientiSuMySqlCercaPerPagamentiCompleannoENote()
+        Ricerche(True)
+    End Sub
+
+    ' The register's other searches: the clients with a deposit due, those born on a day, those
+    ' whose visits' notes hold a text (Ricerca PLUS); on the Access file also by birth year and by
+    ' a detail of their right lenses.
+    Private Shared Sub Ricerche(ByVal remota As Boolean)
+        Dim z As String = If(remota, "z", "")
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Accedi(messaggi)
+        Try
+            If remota Then PassaAMySql(principale)
+            Archivio(remota, "INSERT INTO Anagrafica (RagioneSociale,Cognome,Nome,DataNascita) VALUES ('','Rossi','Maria','1970-05-01 00:00:00'),('','Bianchi','Luca','1980-01-01 00:00:00')")
+            Archivio(remota, "INSERT INTO Scadenzario (Data,Campo2,Fatto,Cliente) SELECT '2026-01-10 00:00:00','Acconto','N',ID FROM Anagrafica WHERE Cognome='Rossi'")
+            Archivio(remota, "INSERT INTO Visite (Cliente,Data,Note1) SELECT ID,'2026-01-10 00:00:00','sospetto glaucoma' FROM Anagrafica WHERE Cognome='Bianchi'")
+            ' Rossi's glasses, with a progressive right lens.
+            Archivio(remota, "INSERT INTO Occhiali (Cliente,Data) SELECT ID,'2026-01-10 00:00:00' FROM Anagrafica WHERE Cognome='Rossi'")
+            Archivio(remota, "INSERT INTO LentiOcchialiDX (Occhiale) SELECT ID FROM Occhiali")
+            Archivio(remota, "INSERT INTO DettaglioLenteDX (Lente,TipoLente) SELECT ID,'Progressiva' FROM LentiOcchialiDX")
+            Programma.Premi(principale, "ClientiToolStripMenuItem1")
+            Dim registro As Form = Modulo(z & "AnagraficaClienti")
+            Attendi(Function() registro.Visible)
+            Dim griglia As DataGridView = Casella(registro, "DataGridView1")
+            Dim trovati As Func(Of String) = Function() String.Join(",", griglia.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells(2).Value))
+            CType(Casella(registro, "RadioButton5"), RadioButton).Checked = True ' Acconti
+            Premi(registro, "Button6")
+            Assert.AreEqual("Rossi", trovati(), "deposits")
+            CType(Casella(registro, "DateTimePicker1"), DateTimePicker).Value = New Date(2026, 5, 1)
+            Premi(registro, "Button7")
+            Assert.AreEqual("Rossi", trovati(), "birthday")
+            CType(Casella(registro, "RadioButton11"), RadioButton).Checked = True ' Visite
+            Scrivi(registro, "TextBox2", "glauc")
+            Premi(registro, "Button10")
+            Assert.AreEqual("Bianchi", trovati(), "visits' notes")
+            If Not remota Then
+                CType(Casella(registro, "NumericUpDown2"), NumericUpDown).Value = 1985
+                CType(Casella(registro, "NumericUpDown1"), NumericUpDown).Value = 1975
+                Premi(registro, "Button18")
+                Assert.AreEqual("Bianchi", trovati(), "birth year")
+                CType(Casella(registro, "RadioButton23"), RadioButton).Checked = True ' Lenti
+                CType(Casella(registro, "ComboBox1"), ComboBox).SelectedItem = "DX"
+                CType(Casella(registro, "ComboBox2"), ComboBox).SelectedItem = "Tipo Lente"
+                CType(Casella(registro, "ComboBox3"), ComboBox).SelectedItem = "Progressiva"
+                Premi(registro, "Button10")
+                Assert.AreEqual("Rossi", trovati(), "lens detail")
+            End If
+        Finally
+            Esci(principale)
+        End Try
         Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
     End Sub
 
@@ -156,10 +215,136 @@ Public Class Clienti
         Finally
             Esci(principale)
         End Try
-        Assert.AreEqual("055123|333444555|1", Archivio(remota, "SELECT Tel2,Cell1,(SELECT count(*) FROM TessereFidelity WHERE IDCliente=Anagrafica.ID) FROM Anagrafica"))
+        Assert.AreEqual("055123|333444555|1970-05-01|1", Archivio(remota, "SELECT Tel2,Cell1,substr(DataNascita,1,10),(SELECT count(*) FROM TessereFidelity WHERE IDCliente=Anagrafica.ID) FROM Anagrafica"))
         Assert.AreEqual("Progressiva|Zeiss", Archivio(remota, "SELECT TipoLente,Fornitore FROM DettaglioLenteDX WHERE Lente=(SELECT ID FROM LentiOcchialiDX)"))
         Assert.AreEqual("1", Archivio(remota, "SELECT count(*) FROM DettaglioMontatura WHERE Occhiale=(SELECT ID FROM Occhiali)"))
         Assert.AreEqual("+0,50|4 D", Archivio(remota, "SELECT CampoA3,CampoA23 FROM Scheda21Punti WHERE CampoA1=(SELECT ID FROM Anagrafica)"))
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+    End Sub
+
+    <Test>
+    Public Sub SchedaClienteAddLenteSXEliminazioniEFattura()
+        SchedaModifiche(False)
+    End Sub
+
+    <Test>
+    Public Sub SchedaClienteSuMySqlAddLenteSXEliminazioniEFattura()
+        SchedaModifiche(True)
+    End Sub
+
+    ' The client card's other work: the near sight from the ADD, the left lens and its details, a
+    ' contact lens card modified; lens, glasses and contact lens card deleted; the invoice.
+    Private Shared Sub SchedaModifiche(ByVal remota As Boolean)
+        Dim z As String = If(remota, "z", "")
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Accedi(messaggi)
+        Try
+            If remota Then PassaAMySql(principale)
+            Archivio(remota, "INSERT INTO Anagrafica (RagioneSociale,Cognome,Nome,DataNascita) VALUES ('','Rossi','Maria','1970-05-01 00:00:00')")
+            ' The shop's data and a payment, which the invoice needs.
+            Archivio(remota, "INSERT INTO DatiFatture (ID,Nome,Via,N,CAP,Citta,Stato,Piva,CF,Reg,Logo) VALUES (0,'Ottica Sole','Via Roma','1','50100','Firenze','Italia','01234567890','','','')")
+            Archivio(remota, "INSERT INTO Pagamento (Nome) VALUES ('Contanti')")
+            Dim scheda As Form = ApriScheda(principale, remota)
+            ' A new visit: APPLICA ADD (answered Yes) gives the near sphere from the far one.
+            Premi(scheda, "Button11")
+            CType(Casella(scheda, "DataGridView1"), DataGridView).Item(0, 0).Value = "-1,25"
+            Scrivi(scheda, "TextBox38", "2,00")
+            Premi(scheda, "Button50")
+            Premi(scheda, "Button3")
+            Assert.AreEqual("0,75", Archivio(remota, "SELECT SferaDV FROM Visite").TrimStart("+"c))
+            ' Glasses with a right and a left lens; the left lens's details saved from their form.
+            Premi(scheda, "Button12")
+            Scrivi(scheda, "TextBox12", "Classic")
+            Premi(scheda, "Button13")
+            Premi(scheda, "Button15")
+            Premi(scheda, "Button17")
+            Premi(scheda, "Button20")
+            Scrivi(scheda, "TextBox32", "Monofocale")
+            Premi(scheda, "Button24")
+            Assert.AreEqual("Monofocale", Archivio(remota, "SELECT Note1 FROM LentiOcchialiSX"))
+            Premi(scheda, "Button28")
+            Dim lente As Form = Modulo(z & "DettagliLenteDS")
+            Scrivi(lente, "TextBox3", "Monofocale", "TextBox4", "Hoya")
+            Premi(lente, "Button2")
+            lente.Close()
+            Assert.AreEqual("Monofocale|Hoya", Archivio(remota, "SELECT TipoLente,Fornitore FROM DettaglioLenteSX WHERE Lente=(SELECT ID FROM LentiOcchialiSX)"))
+            ' The right lens deleted, then the glasses (answered Yes).
+            Premi(scheda, "Button48")
+            Assert.AreEqual("0|1", Archivio(remota, "SELECT (SELECT count(*) FROM LentiOcchialiDX),(SELECT count(*) FROM Occhiali)"))
+            Premi(scheda, "Button14")
+            Assert.AreEqual("0", Archivio(remota, "SELECT count(*) FROM Occhiali"))
+            ' A contact lens card saved, modified with SALVA LAC, and deleted.
+            Premi(scheda, "Button7")
+            Scrivi(scheda, "TextBox72", "Lentix")
+            Premi(scheda, "Button32")
+            Scrivi(scheda, "TextBox72", "Acuvue")
+            Premi(scheda, "Button6")
+            Assert.AreEqual("Acuvue", Archivio(remota, "SELECT ProduttoreD FROM LentineScheda"))
+            Premi(scheda, "Button35")
+            Assert.AreEqual("0", Archivio(remota, "SELECT count(*) FROM LentineScheda"))
+            ' IMMAGINI CLIENTE: a picture added from its file, described, saved and deleted; the
+            ' pictures stay in the Access file, under the card's client.
+            Premi(scheda, "Button9")
+            Dim immagini As Form = Modulo("ImmaginiCliente")
+            Attendi(Function() immagini.Visible)
+            Dim foto As String = Path.Combine(Path.GetTempPath(), "occhio.png")
+            Using immagine As New Bitmap(8, 8)
+                immagine.Save(foto, Drawing.Imaging.ImageFormat.Png)
+            End Using
+            CType(Casella(immagini, "OpenFileDialog1"), OpenFileDialog).FileName = foto
+            ConDialoghi(Sub() Premi(immagini, "Button1"))
+            Dim foto2 As String = Sqlite("Database.mdb", "SELECT Percorso FROM ImmaginiCliente WHERE IDcliente=" & Archivio(remota, "SELECT ID FROM Anagrafica"))
+            Assert.IsTrue(File.Exists(foto2.Replace("\", "/")), foto2)
+            Dim foto3 As DataGridView = Casella(immagini, "DataGridView1")
+            Dim clic As Action = Sub()
+                                     foto3.CurrentCell = foto3.Item(1, 0)
+                                     immagini.GetType().GetMethod("DataGridView1_CellClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(immagini, New Object() {foto3, New DataGridViewCellEventArgs(1, 0)})
+                                 End Sub
+            clic()
+            Scrivi(immagini, "TextBox3", "Occhio destro")
+            Premi(immagini, "Button2")
+            Assert.AreEqual("Occhio destro", Sqlite("Database.mdb", "SELECT Descrizione FROM ImmaginiCliente"))
+            clic()
+            Premi(immagini, "Button3")
+            Assert.AreEqual("0", Sqlite("Database.mdb", "SELECT count(*) FROM ImmaginiCliente"))
+            Assert.IsFalse(File.Exists(foto2.Replace("\", "/")))
+            immagini.Close()
+            ' DOCUMENTI E FIRMA: a signature drawn, its expiry confirmed, the document's front and
+            ' back loaded from their files; saved, then chosen in the list and deleted. They stay in
+            ' the Access file, under the card's client.
+            Premi(scheda, "Button54")
+            Dim firma As Form = Modulo("FirmaFacile")
+            Attendi(Function() firma.Visible)
+            Dim evento = Sub(nome As String, argomenti As EventArgs) firma.GetType().GetMethod(nome, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(firma, New Object() {firma, argomenti})
+            evento("PBX_MouseDown", New MouseEventArgs(MouseButtons.Left, 1, 20, 20, 0))
+            evento("PBX_MouseMove", New MouseEventArgs(MouseButtons.Left, 0, 200, 80, 0))
+            evento("PBX_MouseUp", New MouseEventArgs(MouseButtons.Left, 1, 200, 80, 0))
+            CType(Casella(firma, "CheckBox3"), CheckBox).Checked = True
+            For Each lato As String In {"1", "2"}
+                CType(Casella(firma, "OpenFileDialog" & lato), OpenFileDialog).FileName = foto
+                ConDialoghi(Sub() Premi(firma, "Button" & lato))
+                Dim anteprima As PictureBox = Casella(firma, If(lato = "1", "PictureBoxDocF", "PictureBoxDocR"))
+                Attendi(Function() anteprima.Image IsNot Nothing)
+            Next
+            Premi(firma, "Button4")
+            Assert.AreEqual(Archivio(remota, "SELECT ID FROM Anagrafica") & "|1", Sqlite("Database.mdb", "SELECT IDCliente,length(Firma)>0 AND length(DocF)>0 AND length(DocR)>0 FROM FirmaFacile"))
+            Dim documenti As DataGridView = Casella(firma, "DataGridView1")
+            Assert.AreEqual(1, documenti.RowCount)
+            documenti.CurrentCell = documenti.Item(0, 0)
+            evento("DataGridView1_CellContentDoubleClick", New DataGridViewCellEventArgs(0, 0))
+            Premi(firma, "Button5")
+            Assert.AreEqual("0", Sqlite("Database.mdb", "SELECT count(*) FROM FirmaFacile"))
+            firma.Close()
+            ' FATTURA opens the invoice on the card's client; the button is enabled only with the
+            ' invoices module (Principale.TextBox7), so the form is opened as its handler opens it,
+            ' behind that check.
+            Assert.IsFalse(Casella(scheda, "Button38").Enabled)
+            CType(principale, Form).Controls.Find("FattureINS", True).Single().Text = "SchedaCliente"
+            Dim fattura As Form = Apri(z & "InsFattura")
+            Assert.AreEqual("Rossi Maria " & Archivio(remota, "SELECT ID FROM Anagrafica"), Casella(fattura, "TextBox19").Text & " " & Casella(fattura, "TextBox21").Text & " " & Casella(fattura, "TextBox6").Text)
+        Finally
+            Esci(principale)
+        End Try
         Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
     End Sub
 
@@ -424,8 +609,8 @@ Public Class Clienti
     End Function
 
     ' azione run with its dialogs answered as a user answers them: a print preview printed and
-    ' closed with the preview's own buttons, a folder or file dialog confirmed (OK) on what the
-    ' test set in it.
+    ' closed with the preview's own buttons, a folder or file dialog confirmed (OK, Open) on what
+    ' the test set in it.
     Private Shared Sub ConDialoghi(ByVal azione As Action)
         Dim timer As New Timer With {.Interval = 100}
         AddHandler timer.Tick, Sub()
@@ -436,7 +621,14 @@ Public Class Clienti
                                            pulsanti("Stampa").PerformClick()
                                            pulsanti("Chiudi").PerformClick()
                                        ElseIf f.Modal AndAlso f.GetType().Assembly Is GetType(Form).Assembly AndAlso f.GetType().Name <> "MessageBoxForm" Then
-                                           f.DialogResult = DialogResult.OK
+                                           ' A file dialog with file types opens the file named in it with its
+                                           ' own Open button (Mono's answers Cancel to a bare OK).
+                                           Dim apri As Button = f.Controls.OfType(Of Button)().FirstOrDefault(Function(b) b.Text = "Open")
+                                           If apri IsNot Nothing AndAlso f.Controls.OfType(Of ComboBox)().First().Text <> "" Then
+                                               apri.PerformClick()
+                                           Else
+                                               f.DialogResult = DialogResult.OK
+                                           End If
                                        End If
                                    Next
                                End Sub
