@@ -1,5 +1,4 @@
 Imports System.IO
-Imports System.Data.OleDb
 
 Partial Public Class InsFatturaR
     Inherits System.Windows.Forms.Form
@@ -333,19 +332,9 @@ Partial Public Class InsFatturaR
         End If
     End Sub
     Private Sub ComboBox6_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox6.SelectedIndexChanged
-        ' The connection is opened only for this lookup and closed again afterwards.
-        If objConnection.State = ConnectionState.Closed Then objConnection.Open()
-        ' Looks up the exemption wording for the selected ARTIVA code; only the first row read is
+        ' Looks up the exemption wording for the selected ARTIVA code; only the first row is
         ' shown in TextBox13.
-        Dim mySelectQuery As String = "SELECT CONTENUTO FROM ARTIVA WHERE ARTIVA=?"
-        Dim objCommand As New OleDbCommand(mySelectQuery, objConnection)
-        objCommand.Parameters.AddWithValue("?", ComboBox6.Text)
-        Dim objReader As OleDbDataReader
-        objReader = objCommand.ExecuteReader()
-        objReader.Read()
-        Me.TextBox13.Text = objReader.Item(0).ToString
-        objReader.Close()
-        If objConnection.State = ConnectionState.Open Then objConnection.Close()
+        Me.TextBox13.Text = LeggiValore(Connessione(), "SELECT CONTENUTO FROM ARTIVA WHERE ARTIVA=@p0", ComboBox6.Text).ToString
     End Sub
     Private Sub ComboBox7_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles ComboBox7.KeyPress
         ' Typed keys are swallowed, so the value can only be picked from the list.

@@ -1,10 +1,9 @@
 Imports System.IO
-Imports System.Data.OleDb
+Imports System.Data.Common
 
 Partial Public Class InsFatturaR
     Inherits System.Windows.Forms.Form
 
-    Dim objConnection As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Principale.TextBox5.Text & ";Persist Security Info=False")
     Dim CLIENTE() As Integer
     Dim NumeroRighe As Integer
     Dim NumPagParziale As Integer = 1 'per sapere su quale pagina siamo
@@ -15,6 +14,34 @@ Partial Public Class InsFatturaR
     Dim RigaI As Integer = 0
     Dim RigheAssegnatePerPagina As Integer = 18 'numero di righe articolo assegnate per pagina compilazione con dati
     Dim ARTIVA As Object = 0
+
+    ''' <summary>
+    ''' The storage the form reads and writes: the Access file here, the MySQL server in its z twin.
+    ''' </summary>
+    Protected Overridable Function Connessione() As DbConnection
+        Return ConnessioneAccess()
+    End Function
+
+    ''' <summary>
+    ''' The supplier's form that Modifica Dati Fornitore opens.
+    ''' </summary>
+    Protected Overridable Function SchedaFornitore() As Form
+        Return ModFornitore
+    End Function
+
+    ''' <summary>
+    ''' What ends a SELECT that must give one row only, where the storage's SQL can say so.
+    ''' </summary>
+    Protected Overridable Function PrimaRiga() As String
+        Return ""
+    End Function
+
+    ''' <summary>
+    ''' The date and the time of the Operazioni row, as the storage's log keeps them.
+    ''' </summary>
+    Protected Overridable Function DataOra() As Object()
+        Return {CStr(Now.Date), Now.Hour & ":" & Now.Minute}
+    End Function
 
     Private Sub InsFatturaR_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         On Error GoTo Errore
@@ -58,10 +85,7 @@ Errore:
     ''' DatiFatt and closes, as the invoice forms do.
     ''' </summary>
     Private Sub InsFatturaR_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
-        If objConnection.State = ConnectionState.Closed Then objConnection.Open()
-        Dim conto As Integer = CInt(New OleDbCommand("SELECT count(*) FROM DatiFatture", objConnection).ExecuteScalar())
-        objConnection.Close()
-        If conto = 0 Then
+        If CInt(LeggiValore(Connessione(), "SELECT count(*) FROM DatiFatture")) = 0 Then
             If MsgBox("ATTENZIONE!!!" + Chr(13) + "Prima di poter Registrare Fatture è necessario" + Chr(13) + "inserire i Dati Socetari per l'intestazione" + Chr(13) + Chr(13) + "Si vuole Inserire i Dati Socetari ora?", MsgBoxStyle.YesNo) = vbYes Then
                 DatiFatt.MdiParent = Principale
                 DatiFatt.Show()
@@ -75,21 +99,16 @@ Errore:
     ''' </summary>
     Private Sub Riempi(ByVal lista As ComboBox, ByVal query As String)
         lista.Items.Clear()
-        If objConnection.State = ConnectionState.Closed Then objConnection.Open()
-        Dim lettore As OleDbDataReader = New OleDbCommand(query, objConnection).ExecuteReader()
-        While lettore.Read()
-            lista.Items.Add(lettore(0).ToString)
-        End While
-        lettore.Close()
-        objConnection.Close()
+        For Each riga As DataRow In LeggiRighe(Connessione(), query).Rows
+            lista.Items.Add(riga(0).ToString)
+        Next
     End Sub
 
     Private Sub riempicombofornitori()
         ComboBox1.Items.Clear()
-        If objConnection.State = ConnectionState.Closed Then objConnection.Open()
-        ReDim CLIENTE(CInt(New OleDbCommand("SELECT count(*) FROM Fornitori", objConnection).ExecuteScalar()))
-        Dim lettore As OleDbDataReader = New OleDbCommand("SELECT ID,RagioneSociale,Cognome,Nome FROM Fornitori ORDER BY RagioneSociale, Cognome, Nome", objConnection).ExecuteReader()
-        While lettore.Read()
+        Dim fornitori As DataTable = LeggiRighe(Connessione(), "SELECT ID,RagioneSociale,Cognome,Nome FROM Fornitori ORDER BY RagioneSociale, Cognome, Nome")
+        ReDim CLIENTE(fornitori.Rows.Count)
+        For Each lettore As DataRow In fornitori.Rows
             ' Shown as "Ragione Sociale (Cognome Nome)", "Cognome Nome" or the Ragione Sociale alone.
             If lettore(1).ToString <> "" And lettore(2).ToString <> "" Then
                 ComboBox1.Items.Add(lettore(1).ToString & " (" & lettore(2).ToString & " " & lettore(3).ToString & ")")
@@ -99,18 +118,12 @@ Errore:
                 ComboBox1.Items.Add(lettore(1).ToString)
             End If
             CLIENTE(ComboBox1.Items.Count - 1) = lettore(0)
-        End While
-        lettore.Close()
-        objConnection.Close()
+        Next
     End Sub
 
     Private Sub ComboBox1_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboBox1.SelectedIndexChanged
         If ComboBox1.SelectedIndex < 0 Then Exit Sub
-        If objConnection.State = ConnectionState.Closed Then objConnection.Open()
-        Dim comando As New OleDbCommand("SELECT * FROM Fornitori WHERE ID=?", objConnection)
-        comando.Parameters.AddWithValue("@ID", CLIENTE(ComboBox1.SelectedIndex))
-        Dim lettore As OleDbDataReader = comando.ExecuteReader()
-        lettore.Read()
+        Dim lettore As DataRow = LeggiRighe(Connessione(), "SELECT * FROM Fornitori WHERE ID=@p0", CLIENTE(ComboBox1.SelectedIndex)).Rows(0)
         ' Read by position, in the column order of Fornitori.
         TextBox20.Text = lettore(1).ToString
         TextBox19.Text = lettore(2).ToString
@@ -124,14 +137,12 @@ Errore:
         TextBox9.Text = lettore(4).ToString
         TextBox22.Text = lettore(31).ToString
         TextBox6.Text = CLIENTE(ComboBox1.SelectedIndex)
-        lettore.Close()
-        objConnection.Close()
         Button3.Enabled = True
         Button6.Enabled = DataGridView1.RowCount > 0 And ComboBox4.Text <> ""
     End Sub
 
     Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
-        ModFornitore.Show()
+        SchedaFornitore.Show()
     End Sub
 
     ''' <summary>
@@ -167,77 +178,27 @@ Errore:
     Private Sub registrafattura()
         On Error GoTo Errore
         numerofattura()
-        If objConnection.State = ConnectionState.Closed Then objConnection.Open()
+        Dim cn As DbConnection = Connessione()
         Dim data As Date = DateTimePicker1.Value
-        Dim comando As New OleDbCommand("INSERT INTO FattureR (Numero,NumeroRBis,Giorno,Mese,Anno,Pagamento,ST,SIN,SIM,ARTIVA,Numerazione) VALUES (?,?,?,?,?,?,?,?,?,?,'')", objConnection)
-        comando.Parameters.AddWithValue("@Numero", TextBox1.Text)
-        comando.Parameters.AddWithValue("@NumeroRBis", If(TextBox24.Text.Trim = "", TextBox1.Text, TextBox24.Text))
-        comando.Parameters.AddWithValue("@Giorno", data.Day)
-        comando.Parameters.AddWithValue("@Mese", data.Month)
-        comando.Parameters.AddWithValue("@Anno", data.Year)
-        comando.Parameters.AddWithValue("@Pagamento", ComboBox4.Text)
-        comando.Parameters.AddWithValue("@ST", TextBox15.Text)
-        comando.Parameters.AddWithValue("@SIN", TextBox16.Text)
-        comando.Parameters.AddWithValue("@SIM", TextBox17.Text)
-        comando.Parameters.AddWithValue("@ARTIVA", ComboBox6.Text)
-        comando.ExecuteNonQuery()
-        comando = New OleDbCommand("SELECT ID FROM FattureR WHERE Numero=? AND Anno=? AND Numerazione=''", objConnection)
-        comando.Parameters.AddWithValue("@Numero", TextBox1.Text)
-        comando.Parameters.AddWithValue("@Anno", data.Year)
-        Dim fattura As Integer = CInt(comando.ExecuteScalar())
+        NuovoComando(cn, "INSERT INTO FattureR (Numero,NumeroRBis,Giorno,Mese,Anno,Pagamento,ST,SIN,SIM,ARTIVA,Numerazione) VALUES (" & Segnaposti(10) & ",'')",
+            TextBox1.Text, If(TextBox24.Text.Trim = "", TextBox1.Text, TextBox24.Text), data.Day, data.Month, data.Year, ComboBox4.Text, TextBox15.Text, TextBox16.Text, TextBox17.Text, ComboBox6.Text).ExecuteNonQuery()
+        Dim fattura As Integer = CInt(NuovoComando(cn, "SELECT ID FROM FattureR WHERE Numero=@p0 AND Anno=@p1 AND Numerazione=''", TextBox1.Text, data.Year).ExecuteScalar())
 
         ' DatiFatture holds the one company record, read by position as the invoice forms read it.
-        comando = New OleDbCommand("INSERT INTO IntestazioneFatturaR (Fattura,Nome,Via,N,CAP,Citta,Stato,Piva,CF,Reg,Logo) SELECT ?,Nome,Via,N,CAP,Citta,Stato,Piva,CF,Reg,Logo FROM DatiFatture", objConnection)
-        comando.Parameters.AddWithValue("@Fattura", fattura)
-        comando.ExecuteNonQuery()
-
-        comando = New OleDbCommand("INSERT INTO IvaFattureR (IDFattura,IVA1,IVA2,IVA3,IVA4) VALUES (?,?,?,?,?)", objConnection)
-        comando.Parameters.AddWithValue("@Fattura", fattura)
-        comando.Parameters.AddWithValue("@IVA1", Principale.IVA1.Text)
-        comando.Parameters.AddWithValue("@IVA2", Principale.IVA2.Text)
-        comando.Parameters.AddWithValue("@IVA3", Principale.IVA3.Text)
-        comando.Parameters.AddWithValue("@IVA4", Principale.IVA4.Text)
-        comando.ExecuteNonQuery()
-
-        comando = New OleDbCommand("INSERT INTO ClienteFatturaR (Fattura,RagSociale,Cognome,Nome,Via,N,CAP,Città,Piva,CF,Stato,Provincia,Intestazione) VALUES (?,?,?,?,?,?,?,?,?,?,?,?,?)", objConnection)
-        comando.Parameters.AddWithValue("@Fattura", fattura)
-        comando.Parameters.AddWithValue("@RagSociale", TextBox20.Text)
-        comando.Parameters.AddWithValue("@Cognome", TextBox19.Text)
-        comando.Parameters.AddWithValue("@Nome", TextBox21.Text)
-        comando.Parameters.AddWithValue("@Via", TextBox4.Text)
-        comando.Parameters.AddWithValue("@N", TextBox5.Text)
-        comando.Parameters.AddWithValue("@CAP", TextBox7.Text)
-        comando.Parameters.AddWithValue("@Citta", TextBox3.Text)
-        comando.Parameters.AddWithValue("@Piva", TextBox8.Text)
-        comando.Parameters.AddWithValue("@CF", TextBox9.Text)
-        comando.Parameters.AddWithValue("@Stato", TextBox18.Text)
-        comando.Parameters.AddWithValue("@Provincia", TextBox22.Text)
-        comando.Parameters.AddWithValue("@Intestazione", If(RadioButton1.Checked, "R", "CN"))
-        comando.ExecuteNonQuery()
+        NuovoComando(cn, "INSERT INTO IntestazioneFatturaR (Fattura,Nome,Via,N,CAP,Citta,Stato,Piva,CF,Reg,Logo) SELECT @p0,Nome,Via,N,CAP,Citta,Stato,Piva,CF,Reg,Logo FROM DatiFatture" & PrimaRiga(), fattura).ExecuteNonQuery()
+        NuovoComando(cn, "INSERT INTO IvaFattureR (IDFattura,IVA1,IVA2,IVA3,IVA4) VALUES (" & Segnaposti(5) & ")", fattura, Principale.IVA1.Text, Principale.IVA2.Text, Principale.IVA3.Text, Principale.IVA4.Text).ExecuteNonQuery()
+        NuovoComando(cn, "INSERT INTO ClienteFatturaR (Fattura,RagSociale,Cognome,Nome,Via,N,CAP,Città,Piva,CF,Stato,Provincia,Intestazione) VALUES (" & Segnaposti(13) & ")",
+            fattura, TextBox20.Text, TextBox19.Text, TextBox21.Text, TextBox4.Text, TextBox5.Text, TextBox7.Text, TextBox3.Text, TextBox8.Text, TextBox9.Text, TextBox18.Text, TextBox22.Text, If(RadioButton1.Checked, "R", "CN")).ExecuteNonQuery()
 
         ' Grid columns: 0 unit, 1 quantity, 2 code, 3 description, 4 price, 6 rate (stored as a
         ' fraction), 7 discount, 9 price to three decimals.
         For Each riga As DataGridViewRow In DataGridView1.Rows
-            comando = New OleDbCommand("INSERT INTO ContenutoFatturaR (Fattura,Descrizione,Un,Quantità,PrezzoUni,AliquotaIVA,Sconto,CODICE,Prez3) VALUES (?,?,?,?,?,?,?,?,?)", objConnection)
-            comando.Parameters.AddWithValue("@Fattura", fattura)
-            comando.Parameters.AddWithValue("@Descrizione", riga.Cells(3).Value)
-            comando.Parameters.AddWithValue("@Un", riga.Cells(0).Value)
-            comando.Parameters.AddWithValue("@Quantita", CDbl(riga.Cells(1).Value))
-            comando.Parameters.AddWithValue("@PrezzoUni", CDbl(riga.Cells(4).Value))
-            comando.Parameters.AddWithValue("@AliquotaIVA", CDbl(riga.Cells(6).Value) / 100)
-            comando.Parameters.AddWithValue("@Sconto", CDbl(riga.Cells(7).Value))
-            comando.Parameters.AddWithValue("@CODICE", riga.Cells(2).Value)
-            comando.Parameters.AddWithValue("@Prez3", CDbl(riga.Cells(9).Value))
-            comando.ExecuteNonQuery()
+            NuovoComando(cn, "INSERT INTO ContenutoFatturaR (Fattura,Descrizione,Un,Quantità,PrezzoUni,AliquotaIVA,Sconto,CODICE,Prez3) VALUES (" & Segnaposti(9) & ")",
+                fattura, riga.Cells(3).Value, riga.Cells(0).Value, CDbl(riga.Cells(1).Value), CDbl(riga.Cells(4).Value), CDbl(riga.Cells(6).Value) / 100, CDbl(riga.Cells(7).Value), riga.Cells(2).Value, CDbl(riga.Cells(9).Value)).ExecuteNonQuery()
         Next
 
-        comando = New OleDbCommand("INSERT INTO Operazioni (Data,Ora,Testo,Utente) VALUES (?,?,?,?)", objConnection)
-        comando.Parameters.AddWithValue("@Data", CStr(Now.Date))
-        comando.Parameters.AddWithValue("@Ora", Now.Hour & ":" & Now.Minute)
-        comando.Parameters.AddWithValue("@Testo", "Registrata la Fattura (R) N°" & TextBox1.Text & " del " & data.Year)
-        comando.Parameters.AddWithValue("@Utente", Principale.TextBox6.Text)
-        comando.ExecuteNonQuery()
-        objConnection.Close()
+        Dim quando As Object() = DataOra()
+        EseguiComando(cn, "INSERT INTO Operazioni (Data,Ora,Testo,Utente) VALUES (" & Segnaposti(4) & ")", quando(0), quando(1), "Registrata la Fattura (R) N°" & TextBox1.Text & " del " & data.Year, Principale.TextBox6.Text)
 Errore:
         If Err.Number <> 0 Then
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")

@@ -1,5 +1,4 @@
 Imports System.IO
-Imports System.Data.OleDb
 Imports MySql.Data.MySqlClient
 Partial Public Class InsFatturaR
     Inherits System.Windows.Forms.Form
@@ -372,12 +371,8 @@ Errore:
     ''' date, plus one.
     ''' </summary>
     Private Sub numerofattura()
-        If objConnection.State = ConnectionState.Closed Then objConnection.Open()
-        Dim comando As New OleDbCommand("SELECT max(Numero) FROM FattureR WHERE Anno=? AND Numerazione=''", objConnection)
-        comando.Parameters.AddWithValue("?", DateTimePicker1.Value.Year)
-        Dim numero As Object = comando.ExecuteScalar()
+        Dim numero As Object = LeggiValore(Connessione(), "SELECT max(Numero) FROM FattureR WHERE Anno=@p0 AND Numerazione=''", DateTimePicker1.Value.Year)
         TextBox1.Text = If(IsDBNull(numero) Or numero Is Nothing, 0, CInt(numero)) + 1
-        objConnection.Close()
     End Sub
 
     Private Sub inserisciriga()

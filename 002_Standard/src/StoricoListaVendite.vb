@@ -2,6 +2,8 @@ Imports System.Data.OleDb
 Imports System.IO
 
 Public Class StoricoListaVendite
+    ' The screen (StoricoListaVendite.Designer.vb) is shared with zStoricoListaVendite.
+    Inherits SchermataStoricoListaVendite
     ''' <summary>
     ''' Built once when the form is created, from the database path in Principale.TextBox5. A later
     ''' change to that path does not reach this form. Methods open the connection when it is closed.
