@@ -1,7 +1,6 @@
 Imports System.IO
 Imports System.Text
 Imports System.Threading
-Imports MySql.Data.MySqlClient
 Imports NUnit.Framework
 
 ' The delivery notes (Contabilità > DDT), quotes and orders (Ordinazioni&Preventivi), each job started
@@ -72,7 +71,7 @@ Public Class Documenti
                           Elimina(principale, "CancellaToolStripMenuItem", If(remota, "zDelDDT", "DelDDT"), "Bianchi")
                           Assert.AreEqual({"Eliminare il DDT N°1 dell'anno " & Now.Year & " ?", "DDT eliminato"}, messaggi.ToArray())
                       End Sub)
-        Assert.AreEqual("0|0|0", Leggi(remota, "SELECT (SELECT count(*) FROM DDT),(SELECT count(*) FROM ContenutoDDT),(SELECT count(*) FROM Table02)"))
+        Vuote(remota, "DDT", "ContenutoDDT", "ClienteDDT", "IntestazioneDDT", "Table02")
     End Sub
 
     <Test>
@@ -181,7 +180,7 @@ Public Class Documenti
                           Elimina(principale, "ToolStripMenuItem44", If(remota, "zDelPreventivo", "DelPreventivo"), "Rossi")
                           Assert.AreEqual({"Eliminare il preventivo N°1 dell'anno " & Now.Year & " ?", "Preventivo eliminato"}, messaggi.ToArray())
                       End Sub)
-        Assert.AreEqual("0|0", Leggi(remota, "SELECT (SELECT count(*) FROM Preventivi),(SELECT count(*) FROM ContenutoPreventivo)"))
+        Vuote(remota, "Preventivi", "ContenutoPreventivo", "ClientePreventivo", "IntestazionePreventivi", "IvaPreventivi", "Table01")
     End Sub
 
     <Test>
@@ -266,7 +265,7 @@ Public Class Documenti
                           Elimina(principale, "ToolStripMenuItem59", If(remota, "zDelOrdinazione", "DelOrdinazione"), "Bianchi")
                           Assert.AreEqual({"Eliminare l'ordinazione N°1 dell'anno " & Now.Year & " ?", "Ordinazione eliminata"}, messaggi.ToArray())
                       End Sub)
-        Assert.AreEqual("0|0", Leggi(remota, "SELECT (SELECT count(*) FROM Ordinazioni),(SELECT count(*) FROM ContenutoOrdinazione)"))
+        Vuote(remota, "Ordinazioni", "ContenutoOrdinazione", "ClienteOrdinazione", "IntestazioneOrdinazione", "IvaOrdinazioni", "MerceOrdinata", "Table01")
     End Sub
 
     <Test>
@@ -446,23 +445,18 @@ Public Class Documenti
         Return documento
     End Function
 
+    ' Each table named holds no rows: the document is gone from every table its emit writes.
+    Private Shared Sub Vuote(ByVal remota As Boolean, ByVal ParamArray tabelle As String())
+        For Each tabella As String In tabelle
+            Assert.AreEqual("0", Leggi(remota, "SELECT count(*) FROM " & tabella), tabella)
+        Next
+    End Sub
+
     ' The rows that sql gives on the Access file, or on the remote database where remota, as
     ' sqlite3 prints them (fields joined by |, rows by line feeds).
     Private Shared Function Leggi(ByVal remota As Boolean, ByVal sql As String) As String
-        If Not remota Then Return Sqlite("Database.mdb", sql)
-        Dim righe As New List(Of String)
-        Using cn As New MySqlConnection(Server)
-            cn.Open()
-            Using r As MySqlDataReader = New MySqlCommand(sql, cn).ExecuteReader()
-                While r.Read()
-                    righe.Add(String.Join("|", Enumerable.Range(0, r.FieldCount).Select(Function(i) Convert.ToString(r(i), Globalization.CultureInfo.InvariantCulture))))
-                End While
-            End Using
-        End Using
-        Return String.Join(vbLf, righe)
+        Return If(remota, MySqlLeggi(sql), Sqlite("Database.mdb", sql))
     End Function
-
-    Private Const Server As String = "Data Source=127.0.0.1;Database=contabilita;User=ottica;Password=ottica;"
 
     ' Two suppliers, two clients, a unit, a payment and the shop's header of each document, on the
     ' Access file or on the remote database.
