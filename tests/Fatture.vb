@@ -12,35 +12,19 @@ Public Class Fatture
 
     <Test>
     Public Sub InsFatturaElencaDueClientiEPrendeIlSecondo()
-        Dim messaggi As New List(Of String)
-        Dim principale As Standard.Principale = Accedi(messaggi)
-        Try
-            Sqlite("Database.mdb", DatiSocietari & DueClienti)
-            Premi(principale, "ToolStripMenuItem11")
-            Dim form As Form = Modulo("InsFattura")
-            Attendi(Function() form.Visible)
-            Dim clienti As ComboBox = Casella(form, "ComboBox1")
-            Assert.AreEqual({"Rossi Mario", "Verdi Anna"}, clienti.Items.Cast(Of Object).Select(Function(o) o.ToString()).ToArray())
-            clienti.SelectedIndex = 1
-            Assert.AreEqual("Verdi|Anna|VRDNNA", String.Join("|", {"TextBox19", "TextBox21", "TextBox9"}.Select(Function(n) Casella(form, n).Text)))
-            Assert.AreEqual(0, messaggi.Count, String.Join(" / ", messaggi))
-        Finally
-            Esci(principale)
-        End Try
-        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+        ElencaClienti(False)
     End Sub
 
     <Test>
     Public Sub zInsFatturaElencaDueClientiEPrendeIlSecondo()
+        ElencaClienti(True)
+    End Sub
+
+    Private Sub ElencaClienti(ByVal remoto As Boolean)
         Dim messaggi As New List(Of String)
         Dim principale As Standard.Principale = Accedi(messaggi)
         Try
-            PassaAMySql(principale)
-            Mysql(DatiSocietari & DueClienti)
-            messaggi.Clear()
-            Premi(principale, "ToolStripMenuItem11")
-            Dim form As Form = Modulo("zInsFattura")
-            Attendi(Function() form.Visible)
+            Dim form As Form = ApriLavoro(principale, remoto, messaggi, DatiSocietari & DueClienti, "ToolStripMenuItem11", "InsFattura")
             Dim clienti As ComboBox = Casella(form, "ComboBox1")
             Assert.AreEqual({"Rossi Mario", "Verdi Anna"}, clienti.Items.Cast(Of Object).Select(Function(o) o.ToString()).ToArray())
             clienti.SelectedIndex = 1
@@ -49,7 +33,7 @@ Public Class Fatture
         Finally
             Esci(principale)
         End Try
-        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+        NessunErrore()
     End Sub
 
     ' Emetti Fattura: a client picked, rows added (Ricava IVA, Calcola %), one modified, the rows of a
@@ -71,11 +55,7 @@ Public Class Fatture
         Dim anteprime As New List(Of String)
         Dim timer As Timer = ChiudiAnteprime(anteprime)
         Try
-            If remoto Then PassaAMySql(principale) : messaggi.Clear()
-            Scrivi(remoto, DatiSocietari & DueClienti & Tabelle)
-            Premi(principale, "ToolStripMenuItem11")
-            Dim form As Form = Modulo(If(remoto, "zInsFattura", "InsFattura"))
-            Attendi(Function() form.Visible)
+            Dim form As Form = ApriLavoro(principale, remoto, messaggi, DatiSocietari & DueClienti & Tabelle, "ToolStripMenuItem11", "InsFattura")
             Riga(form, "1", "Prova", "10", "22", "0")
             Clic(form, "Button8") ' CANCELLA TUTTO
             Assert.AreEqual(0, CType(Casella(form, "DataGridView1"), DataGridView).RowCount)
@@ -100,7 +80,7 @@ Public Class Fatture
             timer.Stop()
             Esci(principale)
         End Try
-        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+        NessunErrore()
         Assert.AreEqual("1|Contanti", Leggi(remoto, "SELECT Numero,Pagamento FROM Fatture"))
         Assert.AreEqual("Verdi|Anna", Leggi(remoto, "SELECT Cognome,Nome FROM ClienteFattura"))
         Assert.AreEqual("Montatura|3|100|0.22" & vbLf & "Lente|1|50|0.22", Leggi(remoto, "SELECT Descrizione,Quantità,PrezzoUni,AliquotaIVA FROM ContenutoFattura ORDER BY ID"))
@@ -126,12 +106,7 @@ Public Class Fatture
         Dim principale As Standard.Principale = Accedi(messaggi)
         Dim timer As Timer = RispondiInputBox("7")
         Try
-            If remoto Then PassaAMySql(principale)
-            Scrivi(remoto, DatiSocietari & DueClienti & Tabelle)
-            messaggi.Clear()
-            Premi(principale, "ToolStripMenuItem11")
-            Dim form As Form = Modulo(If(remoto, "zInsFattura", "InsFattura"))
-            Attendi(Function() form.Visible)
+            Dim form As Form = ApriLavoro(principale, remoto, messaggi, DatiSocietari & DueClienti & Tabelle, "ToolStripMenuItem11", "InsFattura")
             CType(Casella(form, "ComboBox1"), ComboBox).SelectedIndex = 1
             Riga(form, "1", "Occhiali", "100", "4", "0")
             Chiama(form, "Button12_Click") ' Split payment
@@ -145,7 +120,7 @@ Public Class Fatture
             timer.Stop()
             Esci(principale)
         End Try
-        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+        NessunErrore()
         Assert.AreEqual("7", Leggi(remoto, "SELECT Numero FROM Fatture"))
         Assert.AreEqual(If(remoto, "Occhiali", "Occhiali (AD) ") & "|100|4" & vbLf & "IVA a Vs. carico ex art.17-ter,DPR n.633/72|0|0", Leggi(remoto, "SELECT Descrizione,PrezzoUni,CAST(ROUND(AliquotaIVA*100) AS INTEGER) FROM ContenutoFattura ORDER BY ID"))
     End Sub
@@ -169,15 +144,8 @@ Public Class Fatture
         Dim anteprime As New List(Of String)
         Dim timer As Timer = ChiudiAnteprime(anteprime)
         Try
-            If remoto Then PassaAMySql(principale)
-            Scrivi(remoto, DatiSocietari & DueClienti & Tabelle & UnaFattura)
-            messaggi.Clear()
-            Premi(principale, "ToolStripMenuItem3")
-            Dim form As Form = Modulo(If(remoto, "zModFattura", "ModFattura"))
-            Attendi(Function() form.Visible)
-            Scegli(form, "ComboBox1", "2025")
-            Scegli(form, "ComboBox9", "3")
-            Scegli(form, "ComboBox7", "1")
+            Dim form As Form = ApriLavoro(principale, remoto, messaggi, DatiSocietari & DueClienti & Tabelle & UnaFattura, "ToolStripMenuItem3", "ModFattura")
+            ScegliDocumento(form)
             Dim righe As DataGridView = Casella(form, "DataGridView1")
             Assert.AreEqual(1, righe.RowCount)
             Assert.AreEqual("Verdi", Casella(form, "TextBox19").Text)
@@ -196,7 +164,7 @@ Public Class Fatture
             timer.Stop()
             Esci(principale)
         End Try
-        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+        NessunErrore()
         Assert.AreEqual("1|10|3|2025|Bonifico", Leggi(remoto, "SELECT Numero,Giorno,Mese,Anno,Pagamento FROM Fatture"))
         Assert.AreEqual("Montatura|3|100" & vbLf & "Astuccio|1|10", Leggi(remoto, "SELECT Descrizione,Quantità,PrezzoUni FROM ContenutoFattura ORDER BY ID"))
         Assert.AreEqual("Verdi|Anna|VRDNNA", Leggi(remoto, "SELECT Cognome,Nome,CF FROM ClienteFattura"))
@@ -220,15 +188,8 @@ Public Class Fatture
         Dim anteprime As New List(Of String)
         Dim timer As Timer = ChiudiAnteprime(anteprime)
         Try
-            If remoto Then PassaAMySql(principale)
-            Scrivi(remoto, DatiSocietari & DueClienti & Tabelle & UnaFattura & "INSERT INTO Table03 (Codice,CampoA1,Note1) VALUES ('1','','');")
-            messaggi.Clear()
-            Premi(principale, "ToolStripMenuItem4")
-            Dim form As Form = Modulo(If(remoto, "zDelFattura", "DelFattura"))
-            Attendi(Function() form.Visible)
-            Scegli(form, "ComboBox1", "2025")
-            Scegli(form, "ComboBox9", "3")
-            Scegli(form, "ComboBox7", "1")
+            Dim form As Form = ApriLavoro(principale, remoto, messaggi, DatiSocietari & DueClienti & Tabelle & UnaFattura & "INSERT INTO Table03 (Codice,CampoA1,Note1) VALUES ('1','','');", "ToolStripMenuItem4", "DelFattura")
+            ScegliDocumento(form)
             Dim righe As DataGridView = Casella(form, "DataGridView1")
             Assert.AreEqual("Montatura|2|100,00|244,00", String.Join("|", {3, 1, 4, 8}.Select(Function(c) righe.Rows(0).Cells(c).Value)))
             Assert.AreEqual("Verdi|Anna", Casella(form, "TextBox19").Text & "|" & Casella(form, "TextBox21").Text)
@@ -240,7 +201,7 @@ Public Class Fatture
             timer.Stop()
             Esci(principale)
         End Try
-        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+        NessunErrore()
         For Each tabella As String In {"Fatture", "ContenutoFattura", "ClienteFattura", "IntestazioneFattura", "IvaFatture", "Table01", "Table03"}
             Assert.AreEqual("0", Leggi(remoto, "SELECT count(*) FROM " & tabella), tabella)
         Next
@@ -263,12 +224,7 @@ Public Class Fatture
         Dim messaggi As New List(Of String)
         Dim principale As Standard.Principale = Accedi(messaggi)
         Try
-            If remoto Then PassaAMySql(principale)
-            Scrivi(remoto, DatiSocietari & DueClienti & Tabelle & UnaFattura)
-            messaggi.Clear()
-            Premi(principale, "ToolStripMenuItem15")
-            Dim form As Form = Modulo(If(remoto, "zVisualFattura", "VisualFattura"))
-            Attendi(Function() form.Visible)
+            Dim form As Form = ApriLavoro(principale, remoto, messaggi, DatiSocietari & DueClienti & Tabelle & UnaFattura, "ToolStripMenuItem15", "VisualFattura")
             Dim lista As DataGridView = Casella(form, "DataGridView4")
             Assert.AreEqual("2025|3|10|1|Verdi Anna", String.Join("|", lista.Rows(0).Cells.Cast(Of DataGridViewCell).Take(5).Select(Function(c) c.Value.ToString().Trim())))
             lista.CurrentCell = lista.Rows(0).Cells(0)
@@ -285,7 +241,7 @@ Public Class Fatture
         Finally
             Esci(principale)
         End Try
-        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+        NessunErrore()
         Assert.GreaterOrEqual(pdf.Length, 1, "PDF")
     End Sub
 
@@ -333,7 +289,7 @@ Public Class Fatture
         Finally
             Esci(principale)
         End Try
-        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+        NessunErrore()
         Dim oggi As Date = Date.Today
         Dim fattura As String = Leggi(remoto, "SELECT ID FROM FattureR")
         Assert.AreEqual("1|F-88|" & oggi.Day & "|" & oggi.Month & "|" & oggi.Year & "|Bonifico|", Leggi(remoto, "SELECT Numero,NumeroRBis,Giorno,Mese,Anno,Pagamento,Numerazione FROM FattureR"))
@@ -361,15 +317,8 @@ Public Class Fatture
         Dim anteprime As New List(Of String)
         Dim timer As Timer = ChiudiAnteprime(anteprime)
         Try
-            If remoto Then PassaAMySql(principale)
-            Scrivi(remoto, DatiSocietari & DueFornitori & Tabelle & UnaFatturaRicevuta)
-            messaggi.Clear()
-            Premi(principale, "ToolStripMenuItem13")
-            Dim form As Form = Modulo(If(remoto, "zModFatturaR", "ModFatturaR"))
-            Attendi(Function() form.Visible)
-            Scegli(form, "ComboBox1", "2025")
-            Scegli(form, "ComboBox9", "3")
-            Scegli(form, "ComboBox7", "1")
+            Dim form As Form = ApriLavoro(principale, remoto, messaggi, DatiSocietari & DueFornitori & Tabelle & UnaFatturaRicevuta, "ToolStripMenuItem13", "ModFatturaR")
+            ScegliDocumento(form)
             Dim righe As DataGridView = Casella(form, "DataGridView1")
             Assert.AreEqual(1, righe.RowCount)
             Assert.AreEqual("Lenti Srl", Casella(form, "TextBox20").Text)
@@ -385,7 +334,7 @@ Public Class Fatture
             timer.Stop()
             Esci(principale)
         End Try
-        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+        NessunErrore()
         Assert.AreEqual("1|10|3|2025|Bonifico", Leggi(remoto, "SELECT Numero,Giorno,Mese,Anno,Pagamento FROM FattureR"))
         Assert.AreEqual("Lenti|5|40" & vbLf & "Astuccio|1|10", Leggi(remoto, "SELECT Descrizione,Quantità,PrezzoUni FROM ContenutoFatturaR ORDER BY ID"))
         Assert.AreEqual("Montature Spa|02222222222", Leggi(remoto, "SELECT RagSociale,Piva FROM ClienteFatturaR"))
@@ -407,15 +356,8 @@ Public Class Fatture
         Dim messaggi As New List(Of String)
         Dim principale As Standard.Principale = Accedi(messaggi)
         Try
-            If remoto Then PassaAMySql(principale)
-            Scrivi(remoto, DatiSocietari & DueFornitori & Tabelle & UnaFatturaRicevuta)
-            messaggi.Clear()
-            Premi(principale, "ToolStripMenuItem14")
-            Dim form As Form = Modulo(If(remoto, "zDelFatturaR", "DelFatturaR"))
-            Attendi(Function() form.Visible)
-            Scegli(form, "ComboBox1", "2025")
-            Scegli(form, "ComboBox9", "3")
-            Scegli(form, "ComboBox7", "1")
+            Dim form As Form = ApriLavoro(principale, remoto, messaggi, DatiSocietari & DueFornitori & Tabelle & UnaFatturaRicevuta, "ToolStripMenuItem14", "DelFatturaR")
+            ScegliDocumento(form)
             Dim righe As DataGridView = Casella(form, "DataGridView1")
             Assert.AreEqual("Lenti|5", righe.Rows(0).Cells(3).Value & "|" & righe.Rows(0).Cells(1).Value)
             Assert.AreEqual("Lenti Srl", Casella(form, "TextBox20").Text)
@@ -424,7 +366,7 @@ Public Class Fatture
         Finally
             Esci(principale)
         End Try
-        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+        NessunErrore()
         For Each tabella As String In {"FattureR", "ContenutoFatturaR", "ClienteFatturaR", "IntestazioneFatturaR", "IvaFattureR"}
             Assert.AreEqual("0", Leggi(remoto, "SELECT count(*) FROM " & tabella), tabella)
         Next
@@ -447,12 +389,7 @@ Public Class Fatture
         Dim messaggi As New List(Of String)
         Dim principale As Standard.Principale = Accedi(messaggi)
         Try
-            If remoto Then PassaAMySql(principale)
-            Scrivi(remoto, DatiSocietari & DueFornitori & Tabelle & UnaFatturaRicevuta)
-            messaggi.Clear()
-            Premi(principale, "ToolStripMenuItem16")
-            Dim form As Form = Modulo(If(remoto, "zVisualFatturaR", "VisualFatturaR"))
-            Attendi(Function() form.Visible)
+            Dim form As Form = ApriLavoro(principale, remoto, messaggi, DatiSocietari & DueFornitori & Tabelle & UnaFatturaRicevuta, "ToolStripMenuItem16", "VisualFatturaR")
             Dim lista As DataGridView = Casella(form, "DataGridView4")
             Assert.AreEqual("2025|3|10|77", String.Join("|", lista.Rows(0).Cells.Cast(Of DataGridViewCell).Take(4).Select(Function(c) c.Value.ToString().Trim())))
             StringAssert.Contains("Lenti Srl", lista.Rows(0).Cells(5).Value.ToString())
@@ -464,7 +401,7 @@ Public Class Fatture
         Finally
             Esci(principale)
         End Try
-        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+        NessunErrore()
         Assert.GreaterOrEqual(pdf.Length, 1, "PDF")
     End Sub
 
@@ -487,12 +424,7 @@ Public Class Fatture
         Dim anteprime As New List(Of String)
         Dim timer As Timer = ChiudiAnteprime(anteprime)
         Try
-            If remoto Then PassaAMySql(principale)
-            Scrivi(remoto, DatiSocietari & DueClienti & Tabelle)
-            messaggi.Clear()
-            Premi(principale, "ToolStripMenuItem18")
-            Dim form As Form = Modulo(If(remoto, "zInsRicevutaFiscale", "InsRicevutaFiscale"))
-            Attendi(Function() form.Visible)
+            Dim form As Form = ApriLavoro(principale, remoto, messaggi, DatiSocietari & DueClienti & Tabelle, "ToolStripMenuItem18", "InsRicevutaFiscale")
             CType(Casella(form, "ComboBox1"), ComboBox).SelectedIndex = 1
             Riga(form, "1", "Montatura", "122", "22", "0", "Button4") ' Ricava IVA: 122 lordo = 100 netto
             Riga(form, "2", "Lenti", "50", "4", "0")
@@ -505,7 +437,7 @@ Public Class Fatture
             timer.Stop()
             Esci(principale)
         End Try
-        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+        NessunErrore()
         Assert.AreEqual("1|Contanti", Leggi(remoto, "SELECT Numero,Pagamento FROM RicevuteFiscali"))
         Assert.AreEqual("Verdi|Anna", Leggi(remoto, "SELECT Cognome,Nome FROM ClienteRicevutaFiscale"))
         Assert.AreEqual("Montatura|1|100" & vbLf & "Lenti|2|50", Leggi(remoto, "SELECT Descrizione,Quantità,PrezzoUni FROM ContenutoRicevutaFiscale ORDER BY ID"))
@@ -530,15 +462,8 @@ Public Class Fatture
         Dim anteprime As New List(Of String)
         Dim timer As Timer = ChiudiAnteprime(anteprime)
         Try
-            If remoto Then PassaAMySql(principale)
-            Scrivi(remoto, DatiSocietari & DueClienti & Tabelle & UnaRicevuta)
-            messaggi.Clear()
-            Premi(principale, "ToolStripMenuItem19")
-            Dim form As Form = Modulo(If(remoto, "zModRicevutaFiscale", "ModRicevutaFiscale"))
-            Attendi(Function() form.Visible)
-            Scegli(form, "ComboBox1", "2025")
-            Scegli(form, "ComboBox9", "3")
-            Scegli(form, "ComboBox7", "1")
+            Dim form As Form = ApriLavoro(principale, remoto, messaggi, DatiSocietari & DueClienti & Tabelle & UnaRicevuta, "ToolStripMenuItem19", "ModRicevutaFiscale")
+            ScegliDocumento(form)
             Assert.AreEqual(1, CType(Casella(form, "DataGridView1"), DataGridView).RowCount)
             Assert.AreEqual("Verdi", Casella(form, "TextBox19").Text)
             Riga(form, "1", "Astuccio", "10", "22", "0")
@@ -551,7 +476,7 @@ Public Class Fatture
             timer.Stop()
             Esci(principale)
         End Try
-        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+        NessunErrore()
         Assert.AreEqual("1|10|3|2025|Bonifico", Leggi(remoto, "SELECT Numero,Giorno,Mese,Anno,Pagamento FROM RicevuteFiscali"))
         Assert.AreEqual("Montatura|2|100" & vbLf & "Astuccio|1|10", Leggi(remoto, "SELECT Descrizione,Quantità,PrezzoUni FROM ContenutoRicevutaFiscale ORDER BY ID"))
         Assert.AreEqual("Verdi|Anna|VRDNNA", Leggi(remoto, "SELECT Cognome,Nome,CF FROM ClienteRicevutaFiscale"))
@@ -573,15 +498,8 @@ Public Class Fatture
         Dim messaggi As New List(Of String)
         Dim principale As Standard.Principale = Accedi(messaggi)
         Try
-            If remoto Then PassaAMySql(principale)
-            Scrivi(remoto, DatiSocietari & DueClienti & Tabelle & UnaRicevuta & "INSERT INTO Table03RF (Codice,CampoA1,Note1) VALUES ('1','','');")
-            messaggi.Clear()
-            Premi(principale, "ToolStripMenuItem20")
-            Dim form As Form = Modulo(If(remoto, "zDelRicevutaFiscale", "DelRicevutaFiscale"))
-            Attendi(Function() form.Visible)
-            Scegli(form, "ComboBox1", "2025")
-            Scegli(form, "ComboBox9", "3")
-            Scegli(form, "ComboBox7", "1")
+            Dim form As Form = ApriLavoro(principale, remoto, messaggi, DatiSocietari & DueClienti & Tabelle & UnaRicevuta & "INSERT INTO Table03RF (Codice,CampoA1,Note1) VALUES ('1','','');", "ToolStripMenuItem20", "DelRicevutaFiscale")
+            ScegliDocumento(form)
             Dim righe As DataGridView = Casella(form, "DataGridView1")
             Assert.AreEqual("Montatura|2", righe.Rows(0).Cells(3).Value & "|" & righe.Rows(0).Cells(1).Value)
             Assert.AreEqual("Verdi", Casella(form, "TextBox19").Text)
@@ -590,7 +508,7 @@ Public Class Fatture
         Finally
             Esci(principale)
         End Try
-        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+        NessunErrore()
         For Each tabella As String In {"RicevuteFiscali", "ContenutoRicevutaFiscale", "ClienteRicevutaFiscale", "IntestazioneRicevutaFiscale", "IvaRicFisc", "Table01", "Table03RF"}
             Assert.AreEqual("0", Leggi(remoto, "SELECT count(*) FROM " & tabella), tabella)
         Next
@@ -613,12 +531,7 @@ Public Class Fatture
         Dim messaggi As New List(Of String)
         Dim principale As Standard.Principale = Accedi(messaggi)
         Try
-            If remoto Then PassaAMySql(principale)
-            Scrivi(remoto, DatiSocietari & DueClienti & Tabelle & UnaRicevuta)
-            messaggi.Clear()
-            Premi(principale, "ToolStripMenuItem21")
-            Dim form As Form = Modulo(If(remoto, "zVisualRicevutaFiscale", "VisualRicevutaFiscale"))
-            Attendi(Function() form.Visible)
+            Dim form As Form = ApriLavoro(principale, remoto, messaggi, DatiSocietari & DueClienti & Tabelle & UnaRicevuta, "ToolStripMenuItem21", "VisualRicevutaFiscale")
             Dim lista As DataGridView = Casella(form, "DataGridView4")
             Dim riga As String = String.Join("|", lista.Rows(0).Cells.Cast(Of DataGridViewCell).Select(Function(c) c.Value & ""))
             StringAssert.StartsWith("2025|3|10|1|", riga)
@@ -631,7 +544,7 @@ Public Class Fatture
         Finally
             Esci(principale)
         End Try
-        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+        NessunErrore()
         Assert.GreaterOrEqual(pdf.Length, 1, "PDF")
     End Sub
 
@@ -651,12 +564,7 @@ Public Class Fatture
         Dim messaggi As New List(Of String)
         Dim principale As Standard.Principale = Accedi(messaggi)
         Try
-            If remoto Then PassaAMySql(principale)
-            Scrivi(remoto, DatiSocietari & DueClienti & Tabelle & UnaFattura)
-            messaggi.Clear()
-            Premi(principale, "NumerazioniDateToolStripMenuItem")
-            Dim form As Form = Modulo(If(remoto, "zNumerazioniDateContabilità", "NumerazioniDateContabilità"))
-            Attendi(Function() form.Visible)
+            Dim form As Form = ApriLavoro(principale, remoto, messaggi, DatiSocietari & DueClienti & Tabelle & UnaFattura, "NumerazioniDateToolStripMenuItem", "NumerazioniDateContabilità")
             CType(Casella(form, "RadioButton1"), RadioButton).Checked = True ' Fatture
             CType(Casella(form, "CheckBox1"), CheckBox).Checked = True
             CType(Casella(form, "NumericUpDown1"), NumericUpDown).Value = 2025
@@ -675,7 +583,7 @@ Public Class Fatture
         Finally
             Esci(principale)
         End Try
-        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+        NessunErrore()
         Assert.AreEqual("1|12|4|2025", Leggi(remoto, "SELECT Numero,Giorno,Mese,Anno FROM Fatture"))
     End Sub
 
@@ -722,7 +630,7 @@ Public Class Fatture
         Finally
             Esci(principale)
         End Try
-        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+        NessunErrore()
         Assert.AreEqual("0", Online("SELECT Blocco FROM TABBloccoFatture"))
         Assert.AreEqual("6|INS|1|0|Verdi|Montatura", Online("SELECT concat_ws('|',Numero,Operazione,Negozio1,Negozio2,Cognome,Descrizione) FROM Fatture JOIN ClienteFattura ON ClienteFattura.Fattura=Fatture.ID JOIN ContenutoFattura ON ContenutoFattura.Fattura=Fatture.ID"))
     End Sub
@@ -757,6 +665,30 @@ Public Class Fatture
         "INSERT INTO ClienteRicevutaFiscale (Fattura,RagSociale,Cognome,Nome,Via,N,CAP,Città,Piva,CF,Stato,Provincia,Intestazione) VALUES (1,'','Verdi','Anna','','','','','','VRDNNA','','','CN');" &
         "INSERT INTO ContenutoRicevutaFiscale (Fattura,Descrizione,Un,Quantità,PrezzoUni,AliquotaIVA,Sconto,CODICE,Prez3) VALUES (1,'Montatura','pz',2,100,0.22,0,'',100);" &
         "INSERT INTO Table01 (CampoA7,CampoA8) VALUES ('1','');"
+
+    ' The data put in the storage of the test (MariaDB, after the switch, when remoto), then the job's
+    ' form opened from its menu item (its z twin when remoto), the messages until then forgotten.
+    Private Shared Function ApriLavoro(ByVal principale As Form, ByVal remoto As Boolean, ByVal messaggi As List(Of String), ByVal dati As String, ByVal voce As String, ByVal nome As String) As Form
+        If remoto Then PassaAMySql(principale)
+        Scrivi(remoto, dati)
+        messaggi.Clear()
+        Premi(principale, voce)
+        Dim form As Form = Modulo(If(remoto, "z", "") & nome)
+        Attendi(Function() form.Visible)
+        Return form
+    End Function
+
+    ' Document 1 of March 2025 picked by its year, month and number.
+    Private Shared Sub ScegliDocumento(ByVal form As Form)
+        Scegli(form, "ComboBox1", "2025")
+        Scegli(form, "ComboBox9", "3")
+        Scegli(form, "ComboBox7", "1")
+    End Sub
+
+    ' The job wrote nothing in the program's Error.log.
+    Private Shared Sub NessunErrore()
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+    End Sub
 
     ' An item of a list of the form picked by its text.
     Private Shared Sub Scegli(ByVal form As Form, ByVal lista As String, ByVal voce As String)

@@ -661,38 +661,6 @@ Public Class Marketing
         End Try
     End Sub
 
-    ' What stampa prints through the print preview (its Stampa pressed, as a user does) on the
-    ' cups-pdf printer: the PDF files it becomes.
-    Private Shared Function StampaPdf(ByVal stampa As Action) As String()
-        Dim cartella As String = Path.Combine(Application.StartupPath, "StampeMarketing")
-        If Directory.Exists(cartella) Then Directory.Delete(cartella, True)
-        EseguiStub("print", "setup", """" & cartella & """")
-        Dim timer As New System.Windows.Forms.Timer With {.Interval = 100}
-        AddHandler timer.Tick, Sub()
-                                   For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
-                                       If f.GetType().Name = "PrintPreviewDialog" AndAlso f.Visible Then
-                                           Dim pulsanti As ToolStripItemCollection = f.Controls.OfType(Of ToolStrip)().Single().Items
-                                           pulsanti("Stampa").PerformClick()
-                                           pulsanti("Chiudi").PerformClick()
-                                       End If
-                                   Next
-                               End Sub
-        timer.Start()
-        Try
-            stampa()
-        Finally
-            timer.Stop()
-        End Try
-        Dim pdf As String() = {}
-        For i As Integer = 1 To 300
-            pdf = Directory.GetFiles(cartella, "*.pdf", SearchOption.AllDirectories)
-            If pdf.Length > 0 Then Exit For
-            Threading.Thread.Sleep(200)
-        Next
-        Threading.Thread.Sleep(500)
-        Return pdf
-    End Function
-
     ' An event of the control raised (OnClick, OnCellDoubleClick ...), as the user's click raises it.
     Private Shared Sub Evento(ByVal controllo As Control, ByVal nome As String, ByVal e As EventArgs)
         controllo.GetType().GetMethod(nome, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(controllo, {e})

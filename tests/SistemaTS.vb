@@ -315,11 +315,9 @@ Public Class SistemaTS
 
     <Test>
     Public Sub StoricoListaVenditeCercaCorreggeStampaEGeneraLaRicevuta()
-        Dim stampe As String = Stampante("StampeStorico")
         Dim messaggi As New List(Of String)
         Dim principale As Form = Accedi(messaggi)
         Dim dialoghi As Timer = RispondiDialoghi()
-        Dim anteprima As Timer = StampaAnteprime()
         Dim ricevuta As Form
         Try
             Sqlite("Database.mdb", Proprietario)
@@ -348,7 +346,8 @@ Public Class SistemaTS
             Casella(storico, "ComboBox1").Text = "AA"
             CType(Casella(storico, "Button3"), Button).PerformClick()
             ' Anteprima di Stampa, printed from the preview.
-            CType(Casella(storico, "Button15"), Button).PerformClick()
+            Dim stampe As String() = StampaPdf(Sub() CType(Casella(storico, "Button15"), Button).PerformClick())
+            Assert.IsTrue(stampe.Any(Function(f) New FileInfo(f).Length > 0))
             ' Genera Ricevuta Fiscale: what the form hands InsRicevutaFiscale.
             CType(Casella(storico, "Button5"), Button).PerformClick()
             ricevuta = Modulo("InsRicevutaFiscale")
@@ -358,13 +357,11 @@ Public Class SistemaTS
             CType(Casella(storico, "Button7"), Button).PerformClick()
             Assert.IsTrue(Modulo("SistemaTSGestione").Visible)
         Finally
-            anteprima.Stop()
             dialoghi.Stop()
             Esci(principale)
         End Try
         Assert.AreEqual("RSSMRA80A01H501U|3|AD" & vbLf & "RSSMRA80A01H501U|3|AA" & vbLf & "|2|AD",
                         Sqlite("Database.mdb", "SELECT TesseraSanitaria,NumeroCassa,TipoSpesa FROM StoricoListaVendite ORDER BY ID"))
-        Attendi(Function() Directory.Exists(stampe) AndAlso Directory.GetFiles(stampe, "*.pdf", SearchOption.AllDirectories).Any(Function(f) New FileInfo(f).Length > 0))
     End Sub
 
     <Test>
@@ -407,11 +404,9 @@ Public Class SistemaTS
 
     <Test>
     Public Sub UtilityFileCreaIFileDaUnFoglioEDaiDocumentiEStampaUnModulo()
-        Dim stampe As String = Stampante("StampeUtility")
         Dim messaggi As New List(Of String)
         Dim principale As Form = Accedi(messaggi)
         Dim dialoghi As Timer = RispondiDialoghi()
-        Dim anteprima As Timer = StampaAnteprime()
         Dim cartella As String = CartellaVuota()
         Dim uscite As String() = {"fatture", "scontrini", "xml", "documenti"}.Select(Function(c) Directory.CreateDirectory(Path.Combine(cartella, c)).FullName).ToArray()
         ' The sheet another program exports: a header row, two documents, one with no valid fiscal code.
@@ -495,9 +490,9 @@ Public Class SistemaTS
             Esegui(utility, "CreaFileDocumenti", True)
 
             ' STAMPA MODULO 1, printed from its preview.
-            CType(Casella(utility, "Button55"), Button).PerformClick()
+            Dim stampe As String() = StampaPdf(Sub() CType(Casella(utility, "Button55"), Button).PerformClick())
+            Assert.IsTrue(stampe.Any(Function(f) New FileInfo(f).Length > 0))
         Finally
-            anteprima.Stop()
             dialoghi.Stop()
             Esci(principale)
         End Try
@@ -519,33 +514,7 @@ Public Class SistemaTS
         For Each parte As String In {"<dataEmissione>2026-03-10</dataEmissione>", "<dispositivo>1</dispositivo>", "<numDocumento>7</numDocumento>", "<importo>134,21</importo>", "</precompilata>"}
             StringAssert.Contains(parte, xml)
         Next
-        Attendi(Function() Directory.Exists(stampe) AndAlso Directory.GetFiles(stampe, "*.pdf", SearchOption.AllDirectories).Any(Function(f) New FileInfo(f).Length > 0))
     End Sub
-
-    ' The printer stand-in set up to put its PDFs in an empty folder of that name, returned.
-    Private Function Stampante(ByVal cartella As String) As String
-        Dim stampe As String = Path.Combine(Application.StartupPath, cartella)
-        If Directory.Exists(stampe) Then Directory.Delete(stampe, True)
-        EseguiStub("print", "setup", """" & stampe & """")
-        Return stampe
-    End Function
-
-    ' A timer that prints each print preview the program opens, from the preview's own Stampa
-    ' button, then closes it, as a user does (the printer stand-in turns the job into a PDF).
-    Private Function StampaAnteprime() As Timer
-        Dim timer As New Timer With {.Interval = 100}
-        AddHandler timer.Tick, Sub()
-                                   For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
-                                       If f.GetType().Name = "PrintPreviewDialog" AndAlso f.Visible Then
-                                           Dim pulsanti As ToolStripItemCollection = f.Controls.OfType(Of ToolStrip)().Single().Items
-                                           pulsanti("Stampa").PerformClick()
-                                           pulsanti("Chiudi").PerformClick()
-                                       End If
-                                   Next
-                               End Sub
-        timer.Start()
-        Return timer
-    End Function
 
     ' The Sistema TS stand-in started on https://localhost:8730, its archive empty, with the key pair
     ' that "setup" makes; SanitelCF.cer is put in the program's folder, as the program downloads it.
