@@ -264,7 +264,7 @@ Public Class Fatture
         Dim principale As Standard.Principale = Accedi(messaggi)
         Try
             If remoto Then PassaAMySql(principale)
-            Scrivi(remoto, DatiSocietari & DueFornitori & Tabelle)
+            EseguiSu(remoto, DatiSocietari & DueFornitori & Tabelle)
             messaggi.Clear()
             Premi(principale, "AnagraficaFornitoriToolStripMenuItem")
             Dim registro As DataGridView = Casella(Modulo(If(remoto, "zAnagraficaFornitori", "AnagraficaFornitori")), "DataGridView1")
@@ -670,7 +670,7 @@ Public Class Fatture
     ' form opened from its menu item (its z twin when remoto), the messages until then forgotten.
     Private Shared Function ApriLavoro(ByVal principale As Form, ByVal remoto As Boolean, ByVal messaggi As List(Of String), ByVal dati As String, ByVal voce As String, ByVal nome As String) As Form
         If remoto Then PassaAMySql(principale)
-        Scrivi(remoto, dati)
+        EseguiSu(remoto, dati)
         messaggi.Clear()
         Premi(principale, voce)
         Dim form As Form = Modulo(If(remoto, "z", "") & nome)
@@ -750,11 +750,6 @@ Public Class Fatture
         Return timer
     End Function
 
-    ' Statements run on the Access file (sqlite3) or, remoto, on MariaDB.
-    Private Shared Sub Scrivi(ByVal remoto As Boolean, ByVal sql As String)
-        If remoto Then Mysql(sql) Else Sqlite("Database.mdb", sql)
-    End Sub
-
     ' A query's rows as sqlite3 prints them (columns joined by |, rows by a line feed), on the Access
     ' file or, remoto, on MariaDB.
     Private Shared Function Leggi(ByVal remoto As Boolean, ByVal sql As String) As String
@@ -774,14 +769,6 @@ Public Class Fatture
     ' Statements run on the online invoices of the circuit (fattureonline); the first column of the last one's first row.
     Private Shared Function Online(ByVal sql As String) As Object
         Using cn As New MySqlConnection("Data Source=127.0.0.1;Database=fattureonline;User=ottica;Password=ottica;")
-            cn.Open()
-            Return New MySqlCommand(sql, cn).ExecuteScalar()
-        End Using
-    End Function
-
-    ' A statement run on the remote database (contabilita); the first column of its first row.
-    Private Shared Function Mysql(ByVal sql As String) As Object
-        Using cn As New MySqlConnection(Server)
             cn.Open()
             Return New MySqlCommand(sql, cn).ExecuteScalar()
         End Using

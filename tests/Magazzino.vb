@@ -144,7 +144,7 @@ Public Class Magazzino
         Dim messaggi As New List(Of String)
         Dim principale As Form = AccediSu(messaggi, remota)
         Try
-            Esegui(remota, DueMerci)
+            EseguiSu(remota, DueMerci)
             Premi(principale, "ModificaMerceToolStripMenuItem")
             Dim scheda As Form = Modulo(If(remota, "zModMerce", "ModMerce"))
             Casella(scheda, "TextBox1").Text = "4006381333931"
@@ -156,7 +156,7 @@ Public Class Magazzino
         Finally
             Esci(principale)
         End Try
-        Assert.AreEqual("RB2140 Nero|RB1|150" & vbLf & "Astuccio|AS1|5", Leggi(remota, "SELECT Campo1,CODINT,PrezzoV FROM Merce JOIN Materiale ON Materiale.Merce=Merce.ID ORDER BY Merce.ID").Replace(".0", ""))
+        Assert.AreEqual("RB2140 Nero|RB1|150" & vbLf & "Astuccio|AS1|5", LeggiSu(remota, "SELECT Campo1,CODINT,PrezzoV FROM Merce JOIN Materiale ON Materiale.Merce=Merce.ID ORDER BY Merce.ID").Replace(".0", ""))
     End Sub
 
     ' Merce&Magazzini > Elimina Merce: the item found by its barcode and, answered Yes, deleted with
@@ -175,7 +175,7 @@ Public Class Magazzino
         Dim messaggi As New List(Of String)
         Dim principale As Form = AccediSu(messaggi, remota)
         Try
-            Esegui(remota, DueMerci)
+            EseguiSu(remota, DueMerci)
             Premi(principale, "EliminaMerceToolStripMenuItem")
             Dim scheda As Form = Modulo(If(remota, "zEliminaMerce", "EliminaMerce"))
             Casella(scheda, "TextBox1").Text = "4006381333931"
@@ -185,7 +185,7 @@ Public Class Magazzino
         Finally
             Esci(principale)
         End Try
-        Assert.AreEqual("2|Astuccio|1", Leggi(remota, "SELECT Merce.ID,Nome,(SELECT count(*) FROM Movimenti) FROM Merce JOIN Materiale ON Materiale.Merce=Merce.ID"))
+        Assert.AreEqual("2|Astuccio|1", LeggiSu(remota, "SELECT Merce.ID,Nome,(SELECT count(*) FROM Movimenti) FROM Merce JOIN Materiale ON Materiale.Merce=Merce.ID"))
     End Sub
 
     ' Merce&Magazzini > Scarico Merce: three of the five pieces loaded into Centrale unloaded by
@@ -204,7 +204,7 @@ Public Class Magazzino
         Dim messaggi As New List(Of String)
         Dim principale As Form = AccediSu(messaggi, remota)
         Try
-            Esegui(remota, DueMerci)
+            EseguiSu(remota, DueMerci)
             Premi(principale, "ScaricoToolStripMenuItem")
             Dim scarico As Form = Modulo(If(remota, "zScaricoMerce", "ScaricoMerce"))
             Casella(scarico, "TextBox1").Text = "4006381333931"
@@ -217,7 +217,7 @@ Public Class Magazzino
         Finally
             Esci(principale)
         End Try
-        Assert.AreEqual("1|SCARICO|3|1", Leggi(remota, "SELECT Merce,Tipologia,Quantita,Magazzino2 FROM Movimenti WHERE Tipologia='SCARICO'").Replace(".0", ""))
+        Assert.AreEqual("1|SCARICO|3|1", LeggiSu(remota, "SELECT Merce,Tipologia,Quantita,Magazzino2 FROM Movimenti WHERE Tipologia='SCARICO'").Replace(".0", ""))
     End Sub
 
     ' Merce&Magazzini > Spostamento Merce: the goods of Centrale shown (Tutti), two pieces of the
@@ -236,7 +236,7 @@ Public Class Magazzino
         Dim messaggi As New List(Of String)
         Dim principale As Form = AccediSu(messaggi, remota)
         Try
-            Esegui(remota, DueMerci)
+            EseguiSu(remota, DueMerci)
             Premi(principale, "SpostamentiToolStripMenuItem")
             Dim sposta As Form = Modulo(If(remota, "zSpostaMerce", "SpostaMerce"))
             CType(Casella(sposta, "RadioButton1"), RadioButton).Checked = True ' Tutti
@@ -255,7 +255,7 @@ Public Class Magazzino
         Finally
             Esci(principale)
         End Try
-        Assert.AreEqual("1|SPOSTAMENTO|2|1|2", Leggi(remota, "SELECT Merce,Tipologia,Quantita,Magazzino1,Magazzino2 FROM Movimenti WHERE Tipologia='SPOSTAMENTO'").Replace(".0", ""))
+        Assert.AreEqual("1|SPOSTAMENTO|2|1|2", LeggiSu(remota, "SELECT Merce,Tipologia,Quantita,Magazzino1,Magazzino2 FROM Movimenti WHERE Tipologia='SPOSTAMENTO'").Replace(".0", ""))
     End Sub
 
     ' Merce&Magazzini > Ricerca Merce: a piece of the description lists the matching goods; the one
@@ -274,7 +274,7 @@ Public Class Magazzino
         Dim messaggi As New List(Of String)
         Dim principale As Form = AccediSu(messaggi, remota)
         Try
-            Esegui(remota, DueMerci & ";INSERT INTO Movimenti (Merce,Data,Tipologia,Quantita,Magazzino1,Magazzino2) VALUES (1,'2026-01-11','SPOSTAMENTO',2,1,2)")
+            EseguiSu(remota, DueMerci & ";INSERT INTO Movimenti (Merce,Data,Tipologia,Quantita,Magazzino1,Magazzino2) VALUES (1,'2026-01-11','SPOSTAMENTO',2,1,2)")
             Premi(principale, "RicercaToolStripMenuItem")
             Dim ricerca As Form = Modulo(If(remota, "zRicercaMerce", "RicercaMerce"))
             Casella(ricerca, "TextBox14").Text = "RB"
@@ -306,7 +306,7 @@ Public Class Magazzino
         Dim principale As Form = AccediSu(messaggi, remota)
         Dim righe As String()
         Try
-            Esegui(remota, DueMerci & ";INSERT INTO Movimenti (Merce,Data,Tipologia,Quantita,Magazzino1,Magazzino2) VALUES (1,'2026-01-11','SPOSTAMENTO',2,1,2),(1,'2026-01-12','SCARICO',1,2,2)")
+            EseguiSu(remota, DueMerci & ";INSERT INTO Movimenti (Merce,Data,Tipologia,Quantita,Magazzino1,Magazzino2) VALUES (1,'2026-01-11','SPOSTAMENTO',2,1,2),(1,'2026-01-12','SCARICO',1,2,2)")
             Premi(principale, "StoricoMerceToolStripMenuItem")
             Dim storico As Form = Modulo(If(remota, "zStoricoMerce", "StoricoMerce"))
             Casella(storico, "TextBox1").Text = "4006381333931"
@@ -407,7 +407,7 @@ Public Class Magazzino
         Dim messaggi As New List(Of String)
         Dim principale As Form = AccediSu(messaggi, remota)
         Try
-            Esegui(remota, "INSERT INTO Magazzino (Nome,Citta) VALUES ('Centrale','Firenze'),('Vetrina','Prato')")
+            EseguiSu(remota, "INSERT INTO Magazzino (Nome,Citta) VALUES ('Centrale','Firenze'),('Vetrina','Prato')")
             Premi(principale, "ToolStripMenuItem38")
             Dim modifica As Form = Modulo(If(remota, "zModMagazzino", "ModMagazzino"))
             CType(Casella(modifica, "ComboBox1"), ComboBox).SelectedIndex = 1
@@ -418,7 +418,7 @@ Public Class Magazzino
         Finally
             Esci(principale)
         End Try
-        Assert.AreEqual("Centrale|Firenze" & vbLf & "Vetrina|Pistoia", Leggi(remota, "SELECT Nome,Citta FROM Magazzino ORDER BY ID"))
+        Assert.AreEqual("Centrale|Firenze" & vbLf & "Vetrina|Pistoia", LeggiSu(remota, "SELECT Nome,Citta FROM Magazzino ORDER BY ID"))
     End Sub
 
     ' Merce&Magazzini > Magazzino > Cancella Magazzino: a warehouse with goods in stock is refused,
@@ -437,7 +437,7 @@ Public Class Magazzino
         Dim messaggi As New List(Of String)
         Dim principale As Form = AccediSu(messaggi, remota)
         Try
-            Esegui(remota, DueMerci)
+            EseguiSu(remota, DueMerci)
             Premi(principale, "ToolStripMenuItem39")
             Dim elimina As Form = Modulo(If(remota, "zDelMagazzino", "DelMagazzino"))
             Dim magazzini As ComboBox = Casella(elimina, "ComboBox1")
@@ -449,7 +449,7 @@ Public Class Magazzino
         Finally
             Esci(principale)
         End Try
-        Assert.AreEqual("Centrale", Leggi(remota, "SELECT Nome FROM Magazzino"))
+        Assert.AreEqual("Centrale", LeggiSu(remota, "SELECT Nome FROM Magazzino"))
     End Sub
 
     ' Merce&Magazzini > Magazzino > Inventario: the stock of Centrale after two pieces moved out and
@@ -571,12 +571,12 @@ Public Class Magazzino
         Dim principale As Form = AccediSu(messaggi, remota)
         Dim pdf As String()
         Try
-            Esegui(remota, "INSERT INTO TabCodaCaricoCodBar (CODBAR,Modello,Colore,Prezzo,Linea) VALUES ('4006381333931','RB2140','Nero',130,'Classic'),('100000000007','Astuccio','Blu',5,'')")
+            EseguiSu(remota, "INSERT INTO TabCodaCaricoCodBar (CODBAR,Modello,Colore,Prezzo,Linea) VALUES ('4006381333931','RB2140','Nero',130,'Classic'),('100000000007','Astuccio','Blu',5,'')")
             Premi(principale, "StampaBarCodeToolStripMenuItem")
             Dim coda As Form = Modulo("zCodaStampaCodBar")
             Assert.AreEqual(2, CType(Casella(coda, "DataGridView1"), DataGridView).Rows.Count)
             pdf = StampaPdf(Sub() CType(Casella(coda, "Button1"), Button).PerformClick())
-            Assert.AreEqual("4006381333931|1|1|1" & vbLf & "100000000007|1|1|2", Leggi(remota, "SELECT CODBAR,Pagina,Riga,Colonna FROM TabCodaStampaCodBar ORDER BY ID"))
+            Assert.AreEqual("4006381333931|1|1|1" & vbLf & "100000000007|1|1|2", LeggiSu(remota, "SELECT CODBAR,Pagina,Riga,Colonna FROM TabCodaStampaCodBar ORDER BY ID"))
             CType(Casella(coda, "Button3"), Button).PerformClick()
             Assert.AreEqual(0, CType(Casella(coda, "DataGridView1"), DataGridView).Rows.Count)
             Assert.AreEqual({"Svuotare la coda di stampa?"}, messaggi.ToArray())
@@ -584,7 +584,7 @@ Public Class Magazzino
             Esci(principale)
         End Try
         Assert.AreEqual(1, pdf.Length)
-        Assert.AreEqual("0", Leggi(remota, "SELECT count(*) FROM TabCodaCaricoCodBar"))
+        Assert.AreEqual("0", LeggiSu(remota, "SELECT count(*) FROM TabCodaCaricoCodBar"))
     End Sub
 
     ' Two warehouses and two items, with their Materiale rows and a load each into Centrale.
@@ -602,15 +602,6 @@ Public Class Magazzino
             messaggi.Clear()
         End If
         Return principale
-    End Function
-
-    ' SQL run on the storage of the test: MariaDB when remota, else Database.mdb.
-    Private Shared Sub Esegui(ByVal remota As Boolean, ByVal sql As String)
-        If remota Then MySqlEsegui(sql) Else Sqlite("Database.mdb", sql)
-    End Sub
-
-    Private Shared Function Leggi(ByVal remota As Boolean, ByVal sql As String) As String
-        Return If(remota, MySqlLeggi(sql), Sqlite("Database.mdb", sql))
     End Function
 
     ' Two warehouses, an item, and a received invoice of three lines: the item, a new code, a

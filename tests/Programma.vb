@@ -226,6 +226,16 @@ Friend Module Programma
 
     Private Const ServerMySql As String = "Data Source=127.0.0.1;Database=contabilita;User=ottica;Password=ottica;"
 
+    ' SQL run on the storage of a test: that remote database when remoto, else Database.mdb.
+    Sub EseguiSu(ByVal remoto As Boolean, ByVal sql As String)
+        If remoto Then MySqlEsegui(sql) Else Sqlite("Database.mdb", sql)
+    End Sub
+
+    ' A query's rows on the storage of a test, as MySqlLeggi or sqlite3 give them.
+    Function LeggiSu(ByVal remoto As Boolean, ByVal sql As String) As String
+        Return If(remoto, MySqlLeggi(sql), Sqlite("Database.mdb", sql))
+    End Function
+
     ' sqlite3 run on the database db beside the program; its output, trimmed.
     Function Sqlite(ByVal db As String, ByVal comando As String) As String
         Dim info As New ProcessStartInfo("sqlite3", """" & Path.Combine(Application.StartupPath, db) & """ """ & comando & """") With {
