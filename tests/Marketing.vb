@@ -212,6 +212,7 @@ Public Class Marketing
         CType(Casella(volantino, "DateTimePicker2"), DateTimePicker).Value = New Date(2030, 11, 30)
         CType(Casella(volantino, "Button1"), Button).PerformClick()
 
+        CType(Casella(volantino, "TabControl1"), TabControl).SelectedIndex = 2 ' the print tab
         Dim elenco As DataGridView = Casella(volantino, "DataGridView8")
         Assert.AreEqual(1, elenco.Rows.Count)
         elenco.CurrentCell = elenco.Rows(0).Cells(1)
