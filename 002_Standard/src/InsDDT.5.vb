@@ -549,6 +549,8 @@ ErrorHandler:
             End If
             PrintPreviewDialog1 = New System.Windows.Forms.PrintPreviewDialog
             PrintPreviewDialog1.Document = PrintDocument1
+            ' Mono's preview leaves its own print controller on the document: the copies go to the printer.
+            PrintPreviewDialog1.Document.PrintController = New System.Drawing.Printing.StandardPrintController()
             If Principale.TextBox8.Text <> "" Then
                 PrintPreviewDialog1.Document.PrinterSettings.PrinterName = Principale.TextBox8.Text
             End If

@@ -248,6 +248,8 @@ Partial Public Class InsFattura
 
                 PrintPreviewDialog1 = New PrintPreviewDialog
                 PrintPreviewDialog1.Document = PrintDocument2
+                ' Mono's preview leaves its own print controller on the document: the copies go to the printer.
+                PrintPreviewDialog1.Document.PrintController = New System.Drawing.Printing.StandardPrintController()
                 If Principale.TextBox8.Text <> "" Then
                     PrintPreviewDialog1.Document.PrinterSettings.PrinterName = Principale.TextBox8.Text
                 End If
@@ -286,6 +288,8 @@ Partial Public Class InsFattura
                 End If
                 PrintPreviewDialog1 = New PrintPreviewDialog
                 PrintPreviewDialog1.Document = PrintDocument1
+                ' Mono's preview leaves its own print controller on the document: the copies go to the printer.
+                PrintPreviewDialog1.Document.PrintController = New System.Drawing.Printing.StandardPrintController()
                 If Principale.TextBox8.Text <> "" Then
                     PrintPreviewDialog1.Document.PrinterSettings.PrinterName = Principale.TextBox8.Text
                 End If

@@ -184,6 +184,8 @@ Partial Public Class InsOrdinazione
 
             PrintPreviewDialog1 = New PrintPreviewDialog
             PrintPreviewDialog1.Document = PrintDocument1
+            ' Mono's preview leaves its own print controller on the document: the copies go to the printer.
+            PrintPreviewDialog1.Document.PrintController = New System.Drawing.Printing.StandardPrintController()
 
             ' Print is called twice to produce the two copies offered in the prompt, and the
             ' preview dialog is never shown.

@@ -24,6 +24,8 @@ Partial Public Class InsPreventivo
 
             PrintPreviewDialog1 = New System.Windows.Forms.PrintPreviewDialog
             PrintPreviewDialog1.Document = PrintDocument1
+            ' Mono's preview leaves its own print controller on the document: the copies go to the printer.
+            PrintPreviewDialog1.Document.PrintController = New System.Drawing.Printing.StandardPrintController()
             ' Print is called twice to produce the two copies offered in the prompt.
             PrintPreviewDialog1.Document.Print()
             PrintPreviewDialog1.Document.Print()

@@ -177,6 +177,8 @@ Partial Public Class InsRicevutaFiscale
 
             PrintPreviewDialog1 = New PrintPreviewDialog()
             PrintPreviewDialog1.Document = PrintDocument1
+            ' Mono's preview leaves its own print controller on the document: the copies go to the printer.
+            PrintPreviewDialog1.Document.PrintController = New System.Drawing.Printing.StandardPrintController()
             ' Each Print sends one copy straight to the printer, and the preview dialog is never
             ' shown.
             PrintPreviewDialog1.Document.Print()

@@ -29,6 +29,8 @@ Partial Public Class zInsDDT
 
             PrintPreviewDialog1 = New PrintPreviewDialog()
             PrintPreviewDialog1.Document = PrintDocument1
+            ' Mono's preview leaves its own print controller on the document: the copies go to the printer.
+            PrintPreviewDialog1.Document.PrintController = New System.Drawing.Printing.StandardPrintController()
             ' Print is called twice to produce the two copies offered. It prints directly without
             ' showing the preview.
             PrintPreviewDialog1.Document.Print()

@@ -115,6 +115,8 @@ Partial Public Class zInsFattura
                 End If
                 Me.PrintPreviewDialog1 = New PrintPreviewDialog
                 Me.PrintPreviewDialog1.Document = Me.PrintDocument2
+                ' Mono's preview leaves its own print controller on the document: the copies go to the printer.
+                Me.PrintPreviewDialog1.Document.PrintController = New System.Drawing.Printing.StandardPrintController()
                 If Principale.TextBox8.Text <> "" Then
                     ' An empty printer name leaves the document on the default printer.
                     Me.PrintPreviewDialog1.Document.PrinterSettings.PrinterName = Principale.TextBox8.Text
@@ -158,6 +160,8 @@ Partial Public Class zInsFattura
                 End If
                 Me.PrintPreviewDialog1 = New PrintPreviewDialog
                 Me.PrintPreviewDialog1.Document = Me.PrintDocument1
+                ' Mono's preview leaves its own print controller on the document: the copies go to the printer.
+                Me.PrintPreviewDialog1.Document.PrintController = New System.Drawing.Printing.StandardPrintController()
                 If Principale.TextBox8.Text <> "" Then
                     Me.PrintPreviewDialog1.Document.PrinterSettings.PrinterName = Principale.TextBox8.Text
                 End If

@@ -58,6 +58,8 @@ Partial Public Class zInsFatturaR
                 ' document's current printer.
                 Me.PrintPreviewDialog1 = New PrintPreviewDialog()
                 Me.PrintPreviewDialog1.Document = Me.PrintDocument1
+                ' Mono's preview leaves its own print controller on the document: the copies go to the printer.
+                Me.PrintPreviewDialog1.Document.PrintController = New System.Drawing.Printing.StandardPrintController()
                 If Principale.TextBox8.Text <> "" Then Me.PrintPreviewDialog1.Document.PrinterSettings.PrinterName = Principale.TextBox8.Text
                 Me.PrintPreviewDialog1.Document.Print()
                 If Principale.TextBox8.Text <> "" Then Me.PrintPreviewDialog1.Document.PrinterSettings.PrinterName = Principale.TextBox8.Text
@@ -90,6 +92,8 @@ Partial Public Class zInsFatturaR
                 End If
                 Me.PrintPreviewDialog1 = New PrintPreviewDialog()
                 Me.PrintPreviewDialog1.Document = Me.PrintDocument2
+                ' Mono's preview leaves its own print controller on the document: the copies go to the printer.
+                Me.PrintPreviewDialog1.Document.PrintController = New System.Drawing.Printing.StandardPrintController()
                 If Principale.TextBox8.Text <> "" Then Me.PrintPreviewDialog1.Document.PrinterSettings.PrinterName = Principale.TextBox8.Text
                 Me.PrintPreviewDialog1.Document.Print()
                 If Principale.TextBox8.Text <> "" Then Me.PrintPreviewDialog1.Document.PrinterSettings.PrinterName = Principale.TextBox8.Text

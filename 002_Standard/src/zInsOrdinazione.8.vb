@@ -240,6 +240,8 @@ Partial Public Class zInsOrdinazione
 
             PrintPreviewDialog1 = New PrintPreviewDialog()
             PrintPreviewDialog1.Document = PrintDocument1
+            ' Mono's preview leaves its own print controller on the document: the copies go to the printer.
+            PrintPreviewDialog1.Document.PrintController = New System.Drawing.Printing.StandardPrintController()
             ' Print is called twice to give the two copies offered in the question.
             PrintPreviewDialog1.Document.Print()
             PrintPreviewDialog1.Document.Print()

@@ -82,6 +82,8 @@ Partial Public Class zInsPreventivo
 
             PrintPreviewDialog1 = New PrintPreviewDialog
             PrintPreviewDialog1.Document = PrintDocument1
+            ' Mono's preview leaves its own print controller on the document: the copies go to the printer.
+            PrintPreviewDialog1.Document.PrintController = New System.Drawing.Printing.StandardPrintController()
             ' Printed twice, once for each copy.
             PrintPreviewDialog1.Document.Print()
             PrintPreviewDialog1.Document.Print()

@@ -63,6 +63,8 @@ Partial Public Class zInsRicevutaFiscale
             ' The dialog is never shown. It only carries the document for the two Print calls.
             PrintPreviewDialog1 = New System.Windows.Forms.PrintPreviewDialog()
             PrintPreviewDialog1.Document = PrintDocument1
+            ' Mono's preview leaves its own print controller on the document: the copies go to the printer.
+            PrintPreviewDialog1.Document.PrintController = New System.Drawing.Printing.StandardPrintController()
             ' Each Print call runs a full print job, so two calls give the two copies.
             PrintPreviewDialog1.Document.Print()
             PrintPreviewDialog1.Document.Print()
