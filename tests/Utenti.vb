@@ -701,6 +701,105 @@ Public Class Utenti
         Assert.AreEqual("Mario", Sqlite(Path.Combine("AutoBackup", Path.GetFileName(copia)), "SELECT Nome FROM Utente"))
     End Sub
 
+    ' The alarm icon opens the alarms; the first is set for a minute ago with its reminder and turned
+    ' on. Saved, the main window's timer shows it at once and turns it off.
+    <Test>
+    Public Sub AllarmeImpostatoVieneMostrato()
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Accedi(messaggi)
+        Dim prima As Date = Now.AddMinutes(-1)
+        Try
+            Premi(principale, "AllarmToolStripMenuItem")
+            Dim allarmi As Form = Modulo("Allarm")
+            Attendi(Function() allarmi.Visible)
+            Assert.AreEqual("Nessuna Nota", Casella(allarmi, "TextBox1").Text)
+            CType(Casella(allarmi, "CheckBox1"), CheckBox).Checked = True
+            CType(Casella(allarmi, "DateTimePicker1"), DateTimePicker).Value = prima.Date
+            CType(Casella(allarmi, "NumericUpDown1"), NumericUpDown).Value = prima.Hour
+            CType(Casella(allarmi, "NumericUpDown6"), NumericUpDown).Value = prima.Minute
+            Casella(allarmi, "TextBox1").Text = "Chiamare il laboratorio"
+            CType(Casella(allarmi, "Button1"), Button).PerformClick()
+            Attendi(Function() messaggi.Count = 2)
+            Assert.AreEqual({"Gli allarmi sono stati salvati.", "ALLARME!!!" & vbCr & "Chiamare il laboratorio"}, messaggi.ToArray())
+            Attendi(Function() Not CType(Casella(principale, "Timer2"), Timer).Enabled)
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual("0|Chiamare il laboratorio|" & prima.Hour & "|" & prima.Minute, Sqlite("Database.mdb", "SELECT OK,Descrizione,Ora1,Min1 FROM Allarme WHERE ID=0"))
+    End Sub
+
+    ' Logging in (Connetti Utente) on the day of a client's birthday shows the birthday reminder.
+    <Test>
+    Public Sub CompleanniAllAccesso()
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Accedi(messaggi)
+        Try
+            Sqlite("Database.mdb", "INSERT INTO Anagrafica (RagioneSociale,Cognome,Nome,DataNascita) VALUES ('','Rossi','Maria','" & Date.Today.AddYears(-40).ToString("yyyy-MM-dd") & " 00:00:00'),('','Bianchi','Luca','" & Date.Today.AddDays(3).AddYears(-30).ToString("yyyy-MM-dd") & " 00:00:00')")
+            Premi(principale, "ToolStripMenuItem48")
+            Premi(principale, "ToolStripMenuItem47")
+            Dim accesso As Form = Modulo("SelUtente")
+            Attendi(Function() accesso.Visible)
+            Casella(accesso, "UsernameTextBox").Text = "Mario"
+            Casella(accesso, "PasswordTextBox").Text = "prova1"
+            CType(Casella(accesso, "OK"), Button).PerformClick()
+            Attendi(Function() Not accesso.Visible)
+            Assert.AreEqual("Compleanni di oggi " & Date.Today.ToString("dd/MM/yyyy") & " :" & vbCr & vbCr & "Rossi Maria" & vbCr & vbCr & "Tanti Auguri anche da TORVALIO!", messaggi(2))
+            Assert.AreEqual(3, messaggi.Count)
+        Finally
+            Esci(principale)
+        End Try
+    End Sub
+
+    ' The SMS module's files, fetched from the maker's site when they are missing (at the start,
+    ' ControllaFileSMSIniziale starts BackgroundWorker4-6, as ControlloMySql starts BackgroundWorker3
+    ' for MySql.Data.dll): the site can't be reached here, so each download fails, as the program's
+    ' other downloads do (the three share one WebClient), and no file is made. The files are set
+    ' aside for the while, and put back.
+    <Test>
+    Public Sub ScaricamentiDalSitoFallisconoSenzaRete()
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Dim nomi As String() = {"Sms_Pub.exe", "Sms_Pub.exe.config", "Dati_SMS.mdb"}
+        Dim errori(2) As Exception
+        Try
+            For i As Integer = 0 To 2
+                Dim n As Integer = i
+                AddHandler CType(Casella(principale, "BackgroundWorker" & (i + 4)), ComponentModel.BackgroundWorker).RunWorkerCompleted, Sub(s, e) errori(n) = e.Error
+                File.Move(Path.Combine(Application.StartupPath, nomi(i)), Path.Combine(Application.StartupPath, nomi(i) & ".da_parte"))
+            Next
+            principale.ControllaFileSMSIniziale()
+            Attendi(Function() errori.All(Function(errore) errore IsNot Nothing))
+            For Each nome As String In nomi
+                Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, nome)), nome)
+            Next
+            Assert.IsEmpty(messaggi)
+        Finally
+            For Each nome As String In nomi
+                If File.Exists(Path.Combine(Application.StartupPath, nome & ".da_parte")) Then
+                    File.Delete(Path.Combine(Application.StartupPath, nome))
+                    File.Move(Path.Combine(Application.StartupPath, nome & ".da_parte"), Path.Combine(Application.StartupPath, nome))
+                End If
+            Next
+            Esci(principale)
+        End Try
+    End Sub
+
+    ' The oculist's register of patients follows the state of the clients' register, which the
+    ' Anagrafica module check sets.
+    <Test>
+    Public Sub AnagraficaPazientiSegueAnagraficaClienti()
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Accedi(messaggi)
+        Try
+            Voce(principale, "ClientiToolStripMenuItem1").Enabled = False
+            Assert.IsFalse(Voce(principale, "AnagraficaToolStripMenuItem").Enabled)
+            Voce(principale, "ClientiToolStripMenuItem1").Enabled = True
+            Assert.IsTrue(Voce(principale, "AnagraficaToolStripMenuItem").Enabled)
+        Finally
+            Esci(principale)
+        End Try
+    End Sub
+
     ' azione run while a timer confirms (OK) the file and folder dialogs it opens, on what the test
     ' set in them or on the file given, typed in; the questions that follow a dialog are answered dopo.
     Private Shared Sub ConDialoghi(ByVal azione As Action, Optional ByVal dopo As DialogResult = DialogResult.Yes, Optional ByVal file As String = Nothing)

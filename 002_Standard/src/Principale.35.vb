@@ -527,4 +527,58 @@ Partial Public Class Principale
         controlloMODULI()
     End Sub
 
+    Private Sub AllarmToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles AllarmToolStripMenuItem.Click
+        Call Audio("Click")
+        Allarm.MdiParent = Me
+        Allarm.Show()
+    End Sub
+
+    ''' <summary>
+    ''' Every second while alarms wait (ControlloAllarm and Allarm start it): the alarm icon blinks,
+    ''' and an alarm that is on and whose day, hour and minute have come is shown once and turned
+    ''' off. With no alarm on, the timer stops.
+    ''' </summary>
+    Private Sub Timer2_Tick(sender As Object, e As EventArgs) Handles Timer2.Tick
+        Dim attivi As DataTable = LeggiRighe(ConnessioneAccess(), "SELECT ID,Data1,Ora1,Min1,Descrizione FROM Allarme WHERE OK=1")
+        If attivi.Rows.Count = 0 Then
+            Timer2.Stop()
+            AllarmToolStripMenuItem.Image = ArcImg.PictureBox10.Image
+            Exit Sub
+        End If
+        AllarmToolStripMenuItem.Image = If(AllarmToolStripMenuItem.Image Is ArcImg.PictureBox11.Image, ArcImg.PictureBox10.Image, ArcImg.PictureBox11.Image)
+        For Each allarme As DataRow In attivi.Rows
+            If CDate(allarme("Data1")).Date.AddHours(allarme("Ora1")).AddMinutes(allarme("Min1")) <= Now Then
+                EseguiComando(ConnessioneAccess(), "UPDATE Allarme SET OK=0 WHERE ID=@p0", allarme("ID"))
+                Timer2.Stop()
+                MsgBox("ALLARME!!!" & vbCr & allarme("Descrizione").ToString, MsgBoxStyle.Exclamation)
+                Timer2.Start()
+            End If
+        Next
+    End Sub
+
+    Private Sub ClientiToolStripMenuItem1_EnabledChanged(sender As Object, e As EventArgs) Handles ClientiToolStripMenuItem1.EnabledChanged
+        ' The oculist's register of patients works on the same clients (the Anagrafica module), so
+        ' it follows the clients' register.
+        AnagraficaToolStripMenuItem.Enabled = ClientiToolStripMenuItem1.Enabled
+    End Sub
+
+    ''' <summary>
+    ''' The files that the start and the SMS module look for, fetched from the maker's site.
+    ''' </summary>
+    Private Sub BackgroundWorker3_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker3.DoWork
+        download1()
+    End Sub
+
+    Private Sub BackgroundWorker4_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker4.DoWork
+        downloadSMS1()
+    End Sub
+
+    Private Sub BackgroundWorker5_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker5.DoWork
+        downloadSMS2()
+    End Sub
+
+    Private Sub BackgroundWorker6_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker6.DoWork
+        downloadSMS3()
+    End Sub
+
 End Class
