@@ -800,6 +800,79 @@ Public Class Utenti
         End Try
     End Sub
 
+    ' Info > Informazioni su: the window shows the licence's validity, which the start read.
+    <Test>
+    Public Sub InformazioniMostraLaValiditaDellaLicenza()
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Accedi(messaggi)
+        Try
+            Premi(principale, "ToolStripMenuItem56")
+            Dim info As Form = Modulo("About")
+            Attendi(Function() info.Visible)
+            StringAssert.StartsWith("Questa Licenza ha validit", Casella(info, "Label1").Text)
+        Finally
+            Esci(principale)
+        End Try
+    End Sub
+
+    ' Info > F.A.Q.: the questions and their answers, two rows each.
+    <Test>
+    Public Sub FAQElencaDomandeERisposte()
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Accedi(messaggi)
+        Try
+            Premi(principale, "FAQToolStripMenuItem")
+            Dim faq As Form = Modulo("FAQ")
+            Attendi(Function() faq.Visible)
+            Dim griglia As DataGridView = Casella(faq, "DataGridView1")
+            Attendi(Function() griglia.Rows.Count > 0)
+            Assert.AreEqual("Quanto Costa il Rinnovo della licenza del software?", griglia.Item(2, 0).Value)
+            Assert.AreEqual("NON CI SONO COSTI DI RINNOVO LICENZA!", griglia.Item(2, 1).Value)
+        Finally
+            Esci(principale)
+        End Try
+    End Sub
+
+    ' Info > Manuale: the online topics can't be had here and no Manuale.pdf stands beside the
+    ' program, so the user is told the manual isn't available.
+    <Test>
+    Public Sub ManualeNonDisponibile()
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Accedi(messaggi)
+        Try
+            Premi(principale, "ToolStripMenuItem55")
+            Attendi(Function() messaggi.Count = 1)
+            Assert.AreEqual("Manuale non disponibile!", messaggi(0))
+        Finally
+            Esci(principale)
+        End Try
+    End Sub
+
+    ' Info > Inserisci Codice Validità: where an e-FReedom code is stored, the start's monthly check
+    ' (ControlloEFReedom, then controlloRinnovo) asks for a validity code. One that ran out on 1
+    ' January 2000 is stored and judged at once: the check refuses it and closes the menus.
+    <Test>
+    Public Sub CodiceValiditaScadutoVieneRifiutato()
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Accedi(messaggi)
+        Try
+            Sqlite("Database.mdb", "INSERT INTO AnagraficaDip (Numero,Tipologia,Set1) VALUES ('1','','')")
+            principale.GetType().GetMethod("ControlloEFReedom", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(principale, Nothing)
+            Premi(principale, "InserisciCodiceValiditàToolStripMenuItem")
+            Dim validita As Form = Modulo("InsRinnovoProdotto")
+            Attendi(Function() validita.Visible)
+            Assert.AreEqual(Sqlite("Database.mdb", "SELECT CodiceHD FROM DatiHardware"), Casella(validita, "TextBox2").Text)
+            Casella(validita, "TextBox1").Text = "902010100900000000000000"
+            CType(Casella(validita, "Button1"), Button).PerformClick()
+            Attendi(Function() messaggi.Count = 1)
+            Assert.AreEqual("Codice di Validità scaduto.", messaggi(0))
+            Assert.IsFalse(Voce(principale, "ClientiToolStripMenuItem").Enabled)
+            Assert.AreEqual("902010100900000000000000", Sqlite("Database.mdb", "SELECT Valore1 FROM Statistica ORDER BY ID DESC LIMIT 1"))
+        Finally
+            Esci(principale)
+        End Try
+    End Sub
+
     ' azione run while a timer confirms (OK) the file and folder dialogs it opens, on what the test
     ' set in them or on the file given, typed in; the questions that follow a dialog are answered dopo.
     Private Shared Sub ConDialoghi(ByVal azione As Action, Optional ByVal dopo As DialogResult = DialogResult.Yes, Optional ByVal file As String = Nothing)
