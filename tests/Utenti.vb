@@ -873,6 +873,38 @@ Public Class Utenti
         End Try
     End Sub
 
+    ' Info > Inserisci Codice Sblocco: the machine's code is shown and the unlock code asked; a wrong
+    ' one is refused, the demo stays locked and its stored code is reset.
+    <Test>
+    Public Sub CodiceSbloccoErratoVieneRifiutato()
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Accedi(messaggi)
+        Dim domanda As String = Nothing
+        Dim risposta As New Timer With {.Interval = 100}
+        AddHandler risposta.Tick, Sub()
+                                      For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                                          If f.Visible AndAlso f.Text = "INSERIMENTO CODICE DI SBLOCCO" Then
+                                              domanda = String.Join(" ", f.Controls.OfType(Of Label).Select(Function(l) l.Text))
+                                              f.Controls.OfType(Of TextBox).First().Text = "123456"
+                                              f.AcceptButton.PerformClick()
+                                          End If
+                                      Next
+                                  End Sub
+        risposta.Start()
+        Try
+            Premi(principale, "ToolStripMenuItem57")
+            Attendi(Function() messaggi.Count = 2)
+            risposta.Stop()
+            StringAssert.Contains("Comunicare il numero " & Sqlite("Database.mdb", "SELECT CodiceHD FROM DatiHardware"), domanda)
+            Assert.AreEqual("Codice Errato!", messaggi(0))
+            Assert.AreEqual("0000000000|-1", Sqlite("Database.mdb", "SELECT Sblocco,Licenza FROM DatiSoftware"))
+            Assert.IsTrue(Voce(principale, "ToolStripMenuItem57").Enabled)
+        Finally
+            risposta.Stop()
+            Esci(principale)
+        End Try
+    End Sub
+
     ' azione run while a timer confirms (OK) the file and folder dialogs it opens, on what the test
     ' set in them or on the file given, typed in; the questions that follow a dialog are answered dopo.
     Private Shared Sub ConDialoghi(ByVal azione As Action, Optional ByVal dopo As DialogResult = DialogResult.Yes, Optional ByVal file As String = Nothing)
