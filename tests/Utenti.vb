@@ -873,6 +873,26 @@ Public Class Utenti
         End Try
     End Sub
 
+    ' Info > Codice e-FReedom: the code is kept for the start's validity check, and logged.
+    <Test>
+    Public Sub CodiceEFReedomVieneSalvato()
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Accedi(messaggi)
+        Try
+            Premi(principale, "CodiceEFReedomToolStripMenuItem")
+            Dim codice As Form = Modulo("Codice_eFReedom")
+            Attendi(Function() codice.Visible)
+            Assert.AreEqual(Sqlite("Database.mdb", "SELECT CodiceHD FROM DatiHardware"), Casella(codice, "TextBox2").Text)
+            Casella(codice, "TextBox1").Text = "EF2020-0042"
+            CType(Casella(codice, "Button1"), Button).PerformClick()
+            Assert.AreEqual({"Il codice e-FReedom è stato salvato."}, messaggi.ToArray())
+            Assert.AreEqual("EF2020-0042", Sqlite("Database.mdb", "SELECT Numero FROM AnagraficaDip"))
+            Assert.AreEqual("1", Sqlite("Database.mdb", "SELECT count(*) FROM Operazioni WHERE Testo='Inserito il codice e-FReedom'"))
+        Finally
+            Esci(principale)
+        End Try
+    End Sub
+
     ' Info > Inserisci Codice Sblocco: the machine's code is shown and the unlock code asked; a wrong
     ' one is refused, the demo stays locked and its stored code is reset.
     <Test>
