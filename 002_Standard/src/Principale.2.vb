@@ -211,7 +211,7 @@ Partial Public Class Principale
 
     End Sub
 
-    Private Sub Principale_KeyDown(sender As Object, e As KeyEventArgs)
+    Private Sub Principale_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
 
     End Sub
 
