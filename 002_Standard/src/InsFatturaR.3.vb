@@ -123,112 +123,33 @@ Partial Public Class InsFatturaR
     ''' appended, so "12" becomes "12,00".
     ''' </summary>
     Private Sub sistemadecimaliMOD()
-        Dim SBASE As Object
-        Dim stringaappoggio As String
         Dim i, k As Integer
-        SBASE = ""
-        '----------MODIFICA---------------------------
-        stringaappoggio = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(4).Value
-        If UBound(Split(stringaappoggio, ",")) = 1 Then
-            If stringaappoggio.LastIndexOf(",") = stringaappoggio.Length - 2 Then
-                SBASE = "0"
-            ElseIf stringaappoggio.LastIndexOf(",") = stringaappoggio.Length - 1 Then
-                SBASE = "00"
-            Else
-                SBASE = ""
-            End If
-        Else
-            SBASE = ",00"
-        End If
-        DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(4).Value = stringaappoggio & SBASE
-        '----------MODIFICA---------------------------
-        stringaappoggio = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value
-        SBASE = ""
-        If UBound(Split(stringaappoggio, ",")) = 1 Then
-            If stringaappoggio.LastIndexOf(",") = stringaappoggio.Length - 2 Then
-                SBASE = "0"
-            ElseIf stringaappoggio.LastIndexOf(",") = stringaappoggio.Length - 1 Then
-                SBASE = "00"
-            Else
-                SBASE = ""
-            End If
-        Else
-            SBASE = ",00"
-        End If
-        DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value = stringaappoggio & SBASE
-        '----------MODIFICA---------------------------
-
-        stringaappoggio = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value
-        SBASE = ""
-        If UBound(Split(stringaappoggio, ",")) = 1 Then
-            If stringaappoggio.LastIndexOf(",") = stringaappoggio.Length - 2 Then
-                SBASE = "0"
-            ElseIf stringaappoggio.LastIndexOf(",") = stringaappoggio.Length - 1 Then
-                SBASE = "00"
-            Else
-                SBASE = ""
-            End If
-        Else
-            SBASE = ",00"
-        End If
-        DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value = stringaappoggio & SBASE
-
-        stringaappoggio = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(8).Value
-        SBASE = ""
-        If UBound(Split(stringaappoggio, ",")) = 1 Then
-            If stringaappoggio.LastIndexOf(",") = stringaappoggio.Length - 2 Then
-                SBASE = "0"
-            ElseIf stringaappoggio.LastIndexOf(",") = stringaappoggio.Length - 1 Then
-                SBASE = "00"
-            Else
-                SBASE = ""
-            End If
-        Else
-            SBASE = ",00"
-        End If
-        DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(8).Value = stringaappoggio & SBASE
+        DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(4).Value = DueDecimali(DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(4).Value)
+        DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value = DueDecimali(DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value)
+        DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value = DueDecimali(DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value)
+        DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(8).Value = DueDecimali(DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(8).Value)
         ' Column 1 of DataGridView2 is skipped; only columns 0, 2 and 3 are padded for the four
         ' VAT rows.
         For k = 0 To 3
             For i = 0 To 3
                 If i <> 1 Then
-                    stringaappoggio = DataGridView2.Rows(k).Cells(i).Value
-                    SBASE = ""
-                    If UBound(Split(stringaappoggio, ",")) = 1 Then
-                        If stringaappoggio.LastIndexOf(",") = stringaappoggio.Length - 2 Then
-                            SBASE = "0"
-                        ElseIf stringaappoggio.LastIndexOf(",") = stringaappoggio.Length - 1 Then
-                            SBASE = "00"
-                        Else
-                            SBASE = ""
-                        End If
-                    Else
-                        SBASE = ",00"
-                    End If
-                    DataGridView2.Rows(k).Cells(i).Value = stringaappoggio & SBASE
+                    DataGridView2.Rows(k).Cells(i).Value = DueDecimali(DataGridView2.Rows(k).Cells(i).Value)
                 End If
             Next
         Next
 
-        stringaappoggio = ""
         For k = 0 To 1
-            stringaappoggio = DataGridView3.Rows(0).Cells(k).Value
-            SBASE = ""
-            If UBound(Split(stringaappoggio, ",")) = 1 Then
-                If stringaappoggio.LastIndexOf(",") = stringaappoggio.Length - 2 Then
-                    SBASE = "0"
-                ElseIf stringaappoggio.LastIndexOf(",") = stringaappoggio.Length - 1 Then
-                    SBASE = "00"
-                Else
-                    SBASE = ""
-                End If
-            Else
-                SBASE = ",00"
-            End If
-            DataGridView3.Rows(0).Cells(k).Value = stringaappoggio & SBASE
+            DataGridView3.Rows(0).Cells(k).Value = DueDecimali(DataGridView3.Rows(0).Cells(k).Value)
         Next
 
     End Sub
+    ' One amount padded by sistemadecimaliMOD's rule (also used by MODrighe).
+    Private Shared Function DueDecimali(ByVal importo As String) As String
+        If UBound(Split(importo, ",")) <> 1 Then Return importo & ",00"
+        If importo.LastIndexOf(",") = importo.Length - 2 Then Return importo & "0"
+        If importo.LastIndexOf(",") = importo.Length - 1 Then Return importo & "00"
+        Return importo
+    End Function
     Private Sub modificariga()
         ' With Resume Next a failing step is skipped and the rest still run, so the row can end up
         ' partly updated. The error surfaces only in the Err check at the end.

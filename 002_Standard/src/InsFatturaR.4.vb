@@ -8,9 +8,9 @@ Partial Public Class InsFatturaR
     ''' <summary>
     ''' The payment options appear only when TextBox20, TextBox19 and TextBox21 are all non-empty.
     ''' If TextBox20 is filled but one of the others is empty, RadioButton1 is selected. If
-    ''' TextBox20 is empty, RadioButton2 is selected.
+    ''' TextBox20 is empty, RadioButton2 is selected. Editing any of the three re-evaluates it.
     ''' </summary>
-    Private Sub TextBox20_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox20.TextChanged
+    Private Sub TextBox20_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox20.TextChanged, TextBox19.TextChanged, TextBox21.TextChanged
         If TextBox20.Text <> "" And TextBox19.Text <> "" And TextBox21.Text <> "" Then
             PictureBox3.Visible = True
             Label28.Visible = True
@@ -30,53 +30,6 @@ Partial Public Class InsFatturaR
             RadioButton2.Checked = True
         End If
     End Sub
-    ''' <summary>
-    ''' Same rule as TextBox20_TextChanged, so that editing any of the three fields re-evaluates it.
-    ''' </summary>
-    Private Sub TextBox19_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox19.TextChanged
-        If TextBox20.Text <> "" And TextBox19.Text <> "" And TextBox21.Text <> "" Then
-            PictureBox3.Visible = True
-            Label28.Visible = True
-            RadioButton1.Visible = True
-            RadioButton2.Visible = True
-        ElseIf TextBox20.Text <> "" And (TextBox19.Text = "" Or TextBox21.Text = "") Then
-            PictureBox3.Visible = False
-            Label28.Visible = False
-            RadioButton1.Visible = False
-            RadioButton2.Visible = False
-            RadioButton1.Checked = True
-        Else
-            PictureBox3.Visible = False
-            Label28.Visible = False
-            RadioButton1.Visible = False
-            RadioButton2.Visible = False
-            RadioButton2.Checked = True
-        End If
-    End Sub
-    ''' <summary>
-    ''' Same rule as TextBox20_TextChanged.
-    ''' </summary>
-    Private Sub TextBox21_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox21.TextChanged
-        If TextBox20.Text <> "" And TextBox19.Text <> "" And TextBox21.Text <> "" Then
-            PictureBox3.Visible = True
-            Label28.Visible = True
-            RadioButton1.Visible = True
-            RadioButton2.Visible = True
-        ElseIf TextBox20.Text <> "" And (TextBox19.Text = "" Or TextBox21.Text = "") Then
-            PictureBox3.Visible = False
-            Label28.Visible = False
-            RadioButton1.Visible = False
-            RadioButton2.Visible = False
-            RadioButton1.Checked = True
-        Else
-            PictureBox3.Visible = False
-            Label28.Visible = False
-            RadioButton1.Visible = False
-            RadioButton2.Visible = False
-            RadioButton2.Checked = True
-        End If
-    End Sub
-
     Private Sub Label24_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Label24.Click
 
     End Sub

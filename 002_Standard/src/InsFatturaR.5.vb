@@ -8,7 +8,7 @@ Partial Public Class InsFatturaR
     ''' threshold are left as they are.
     ''' </summary>
     Private Sub MODrighe()
-        Dim simvol As Object, strinRiga As String
+        Dim simvol As Object
         Dim IVA, j As Integer
 
 
@@ -81,128 +81,28 @@ Partial Public Class InsFatturaR
 
 
                         'aggiorno il valore della riga che è stato modificato e anche le due colonne imponibile e totale riga
-                        simvol = ""
-                        ' Pads a comma-decimal amount to two decimals: "12,5" becomes "12,50",
-                        ' "12," becomes "12,00", and "12" becomes "12,00". "12,345" is left
-                        ' unchanged. Any text that does not contain exactly one comma gets ",00"
-                        ' appended. The same rule is repeated for cells 5, 7 and 8 and for the
-                        ' totals grids.
-                        strinRiga = DataGridView1.Rows(r).Cells(4).Value
-                        If UBound(Split(strinRiga, ",")) = 1 Then
-                            If strinRiga.LastIndexOf(",") = strinRiga.Length - 2 Then
-                                simvol = "0"
-                            Else
-                                If strinRiga.LastIndexOf(",") = strinRiga.Length - 1 Then
-                                    simvol = "00"
-                                Else
-                                    simvol = ""
-                                End If
-                            End If
-                        Else
-                            simvol = ",00"
-                        End If
                         ' The cell now holds text, not a number. Later arithmetic on it relies on
                         ' late-bound conversion.
-                        DataGridView1.Rows(r).Cells(4).Value = strinRiga & simvol
-                        'inizio script correzione decimali*************************************************************************
-                        strinRiga = DataGridView1.Rows(r).Cells(5).Value
-                        simvol = ""
-                        If UBound(Split(strinRiga, ",")) = 1 Then
-                            If strinRiga.LastIndexOf(",") = strinRiga.Length - 2 Then
-                                simvol = "0"
-                            Else
-                                If strinRiga.LastIndexOf(",") = strinRiga.Length - 1 Then
-                                    simvol = "00"
-                                Else
-                                    simvol = ""
-                                End If
-                            End If
-                        Else
-                            simvol = ",00"
-                        End If
-                        DataGridView1.Rows(r).Cells(5).Value = strinRiga & simvol
-                        'inizio script correzione decimali*************************************************************************
-                        strinRiga = DataGridView1.Rows(r).Cells(7).Value
-                        simvol = ""
-                        If UBound(Split(strinRiga, ",")) = 1 Then
-                            If strinRiga.LastIndexOf(",") = strinRiga.Length - 2 Then
-                                simvol = "0"
-                            Else
-                                If strinRiga.LastIndexOf(",") = strinRiga.Length - 1 Then
-                                    simvol = "00"
-                                Else
-                                    simvol = ""
-                                End If
-                            End If
-                        Else
-                            simvol = ",00"
-                        End If
-                        DataGridView1.Rows(r).Cells(7).Value = strinRiga & simvol
-                        'inizio script correzione decimali*************************************************************************
-                        strinRiga = DataGridView1.Rows(r).Cells(8).Value
-                        simvol = ""
-                        If UBound(Split(strinRiga, ",")) = 1 Then
-                            If strinRiga.LastIndexOf(",") = strinRiga.Length - 2 Then
-                                simvol = "0"
-                            Else
-                                If strinRiga.LastIndexOf(",") = strinRiga.Length - 1 Then
-                                    simvol = "00"
-                                Else
-                                    simvol = ""
-                                End If
-                            End If
-                        Else
-                            simvol = ",00"
-                        End If
-                        DataGridView1.Rows(r).Cells(8).Value = strinRiga & simvol
-                        Dim strin As String = ""
+                        DataGridView1.Rows(r).Cells(4).Value = DueDecimali(DataGridView1.Rows(r).Cells(4).Value)
+                        DataGridView1.Rows(r).Cells(5).Value = DueDecimali(DataGridView1.Rows(r).Cells(5).Value)
+                        DataGridView1.Rows(r).Cells(7).Value = DueDecimali(DataGridView1.Rows(r).Cells(7).Value)
+                        DataGridView1.Rows(r).Cells(8).Value = DueDecimali(DataGridView1.Rows(r).Cells(8).Value)
                         ''inserisco i valori nella griglia secondaria riepilogo condizioni di pagamento
                         For n = 0 To 3 ' in quanto possiedo soltanto quattro condizioni di pagamento le prime quattro colonne di datagridview2
                             ' Column 1 of the totals grid is never reformatted here. All four rows
                             ' are padded, not only row 3.
                             For o = 0 To 3
                                 If o <> 1 Then
-                                    strin = DataGridView2.Rows(n).Cells(o).Value
                                     'se sono due cifre spaccate do due cifre
                                     'ALTRIMENTI SE IL NUMERO NON È SPACCATO LO DO SPACCATO
-                                    simvol = ""
-                                    If UBound(Split(strin, ",")) = 1 Then
-                                        If strin.LastIndexOf(",") = strin.Length - 2 Then
-                                            simvol = "0"
-                                        Else
-                                            If strin.LastIndexOf(",") = strin.Length - 1 Then
-                                                simvol = "00"
-                                            Else
-                                                simvol = ""
-                                            End If
-                                        End If
-                                    Else
-                                        simvol = ",00"
-                                    End If
-                                    DataGridView2.Rows(n).Cells(o).Value = strin & simvol
+                                    DataGridView2.Rows(n).Cells(o).Value = DueDecimali(DataGridView2.Rows(n).Cells(o).Value)
                                 End If
                             Next
                         Next
 
                         'inserisco il nuovo valore anche nella griglia del riepilogo 4%(nella terza griglia)
-                        strin = ""
                         For n = 0 To 1
-                            strin = DataGridView3.Rows(0).Cells(n).Value
-                            simvol = ""
-                            If UBound(Split(strin, ",")) = 1 Then
-                                If strin.LastIndexOf(",") = strin.Length - 2 Then
-                                    simvol = "0"
-                                Else
-                                    If strin.LastIndexOf(",") = strin.Length - 1 Then
-                                        simvol = "00"
-                                    Else
-                                        simvol = ""
-                                    End If
-                                End If
-                            Else
-                                simvol = ",00"
-                            End If
-                            DataGridView3.Rows(0).Cells(n).Value = strin & simvol
+                            DataGridView3.Rows(0).Cells(n).Value = DueDecimali(DataGridView3.Rows(0).Cells(n).Value)
                         Next
                     End If
                 Next
