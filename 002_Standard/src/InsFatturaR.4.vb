@@ -62,7 +62,6 @@ Partial Public Class InsFatturaR
         On Error GoTo errDettaglio
         Dim riga As Integer
         Dim a1 As Object
-        Dim A2 As String
         Dim A3 As String
         Dim A4 As String
         Dim a5 As String
@@ -137,116 +136,29 @@ Partial Public Class InsFatturaR
                     DataGridView3.Rows(0).Cells(0).Value = DataGridView3.Rows(0).Cells(0).Value + (DataGridView1.Rows(riga).Cells(7).Value * 1)
                     DataGridView3.Rows(0).Cells(1).Value = DataGridView3.Rows(0).Cells(1).Value + (DataGridView1.Rows(riga).Cells(8).Value * 1)
 
-                    a1 = ""
-                    ' This pads comma-decimal text to two decimals: "12,5" becomes "12,50", "12,"
+                    ' DueDecimali pads comma-decimal text to two decimals: "12,5" becomes "12,50", "12,"
                     ' becomes "12,00", and "12" becomes "12,00". It assumes CStr writes a comma
                     ' separator. The cell then holds text, so later arithmetic on it depends on
                     ' late-bound conversion back to a number.
-                    A2 = CStr(DataGridView1.Rows(riga).Cells(4).Value)
-                    If UBound(Split(A2, ",")) = 1 Then
-                        If A2.LastIndexOf(",") = A2.Length - 2 Then
-                            a1 = "0"
-                        ElseIf A2.LastIndexOf(",") = A2.Length - 1 Then
-                            a1 = "00"
-                        Else
-                            a1 = ""
-                        End If
-                    Else
-                        a1 = ",00"
-                    End If
-                    'riporta nella Cella
-                    DataGridView1.Rows(riga).Cells(4).Value = A2 & a1
-
-                    A2 = CStr(DataGridView1.Rows(riga).Cells(5).Value)
-                    a1 = ""
-                    If UBound(Split(A2, ",")) = 1 Then
-                        If A2.LastIndexOf(",") = A2.Length - 2 Then
-                            a1 = "0"
-                        ElseIf A2.LastIndexOf(",") = A2.Length - 1 Then
-                            a1 = "00"
-                        Else
-                            a1 = ""
-                        End If
-                    Else
-                        a1 = ",00"
-                    End If
-                    'riporta nella Cella
-                    DataGridView1.Rows(riga).Cells(5).Value = A2 & a1
-
-                    A2 = CStr(DataGridView1.Rows(riga).Cells(7).Value)
-                    a1 = ""
-                    If UBound(Split(A2, ",")) = 1 Then
-                        If A2.LastIndexOf(",") = A2.Length - 2 Then
-                            a1 = "0"
-                        ElseIf A2.LastIndexOf(",") = A2.Length - 1 Then
-                            a1 = "00"
-                        Else
-                            a1 = ""
-                        End If
-                    Else
-                        a1 = ",00"
-                    End If
-                    'riporta nella Cella
-                    DataGridView1.Rows(riga).Cells(7).Value = A2 & a1
-
-                    A2 = CStr(DataGridView1.Rows(riga).Cells(8).Value)
-                    a1 = ""
-                    If UBound(Split(A2, ",")) = 1 Then
-                        If A2.LastIndexOf(",") = A2.Length - 2 Then
-                            a1 = "0"
-                        ElseIf A2.LastIndexOf(",") = A2.Length - 1 Then
-                            a1 = "00"
-                        Else
-                            a1 = ""
-                        End If
-                    Else
-                        a1 = ",00"
-                    End If
-                    'riporta nella Cella
-                    DataGridView1.Rows(riga).Cells(8).Value = A2 & a1
+                    DataGridView1.Rows(riga).Cells(4).Value = DueDecimali(DataGridView1.Rows(riga).Cells(4).Value)
+                    DataGridView1.Rows(riga).Cells(5).Value = DueDecimali(DataGridView1.Rows(riga).Cells(5).Value)
+                    DataGridView1.Rows(riga).Cells(7).Value = DueDecimali(DataGridView1.Rows(riga).Cells(7).Value)
+                    DataGridView1.Rows(riga).Cells(8).Value = DueDecimali(DataGridView1.Rows(riga).Cells(8).Value)
 
                     'DataGridView2
-                    A2 = ""
                     ' Rows 0 to 3 are padded, skipping column 1, so DataGridView2 needs at least
                     ' four rows and four columns. This runs again for every matched row.
                     For riga1 = 0 To 3
                         For riga2 = 0 To 3
                             If riga2 <> 1 Then
-                                A2 = CStr(DataGridView2.Rows(riga1).Cells(riga2).Value)
-                                a1 = ""
-                                If UBound(Split(A2, ",")) = 1 Then
-                                    If A2.LastIndexOf(",") = A2.Length - 2 Then
-                                        a1 = "0"
-                                    ElseIf A2.LastIndexOf(",") = A2.Length - 1 Then
-                                        a1 = "00"
-                                    Else
-                                        a1 = ""
-                                    End If
-                                Else
-                                    a1 = ",00"
-                                End If
-                                DataGridView2.Rows(riga1).Cells(riga2).Value = A2 & a1
+                                DataGridView2.Rows(riga1).Cells(riga2).Value = DueDecimali(DataGridView2.Rows(riga1).Cells(riga2).Value)
                             End If
                         Next
                     Next
 
                     'DataGridView3
-                    A2 = ""
                     For riga2 = 0 To 1
-                        A2 = CStr(DataGridView3.Rows(0).Cells(riga2).Value)
-                        a1 = ""
-                        If UBound(Split(A2, ",")) = 1 Then
-                            If A2.LastIndexOf(",") = A2.Length - 2 Then
-                                a1 = "0"
-                            ElseIf A2.LastIndexOf(",") = A2.Length - 1 Then
-                                a1 = "00"
-                            Else
-                                a1 = ""
-                            End If
-                        Else
-                            a1 = ",00"
-                        End If
-                        DataGridView3.Rows(0).Cells(riga2).Value = A2 & a1
+                        DataGridView3.Rows(0).Cells(riga2).Value = DueDecimali(DataGridView3.Rows(0).Cells(riga2).Value)
                     Next
 
                 End If
