@@ -1,14 +1,16 @@
-Imports System.Data.OleDb
+Imports System.Data.Common
 Imports System.IO
 
 ''' <summary>
 ''' Merce Ordinata: the goods ordered to the suppliers (MerceOrdinata, which InsOrdinazione and
 ''' RevOrdinazione write for a confirmed order), each with its order and supplier, and the delivery
-''' of the one picked.
+''' of the one picked. zMerceOrdinata does the same on the remote database.
 ''' </summary>
 Public Class MerceOrdinata
 
-    Dim objConnection As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Principale.TextBox5.Text & ";Persist Security Info=False")
+    Protected Overridable Function Connessione() As DbConnection
+        Return ConnessioneAccess()
+    End Function
 
     Private Sub MerceOrdinata_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         riempimerce()
@@ -21,17 +23,13 @@ Public Class MerceOrdinata
     Private Sub riempimerce()
         On Error GoTo errore
         DataGridView1.Rows.Clear()
-        If objConnection.State = ConnectionState.Closed Then objConnection.Open()
         Dim sql As String = "SELECT m.ID,o.Numero,o.Anno,c.RagSociale,c.Cognome,c.Nome,m.Descrizione,m.Qta,m.DataOrdinazione,m.DataPrevista,m.Consegnata FROM (MerceOrdinata m INNER JOIN Ordinazioni o ON m.IDOrdinazione=o.ID) LEFT JOIN ClienteOrdinazione c ON c.Fattura=o.ID ORDER BY m.Consegnata,m.DataPrevista,m.ID"
-        Dim rs As OleDbDataReader = New OleDbCommand(sql, objConnection).ExecuteReader()
-        While rs.Read()
+        For Each rs As DataRow In LeggiRighe(Connessione(), sql).Rows
             Dim fornitore As String = rs(3).ToString
             If fornitore = "" Then fornitore = rs(4).ToString & " " & rs(5).ToString
             Dim riga As Integer = DataGridView1.Rows.Add(rs(1) & "/" & rs(2), fornitore, rs(6).ToString, rs(7).ToString, Format(rs(8), "dd/MM/yyyy"), Format(rs(9), "dd/MM/yyyy"), rs(10).ToString)
             DataGridView1.Rows(riga).Tag = rs(0)
-        End While
-        rs.Close()
-        If objConnection.State = ConnectionState.Open Then objConnection.Close()
+        Next
         Exit Sub
 errore:
         registraerrore()
@@ -43,12 +41,7 @@ errore:
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         On Error GoTo errore
         If DataGridView1.CurrentRow Is Nothing Then Exit Sub
-        If objConnection.State = ConnectionState.Closed Then objConnection.Open()
-        Dim cmd As New OleDbCommand("UPDATE MerceOrdinata SET Consegnata='SI',DataConsegna=? WHERE ID=?", objConnection)
-        cmd.Parameters.AddWithValue("@DataConsegna", Date.Today)
-        cmd.Parameters.AddWithValue("@ID", DataGridView1.CurrentRow.Tag)
-        cmd.ExecuteNonQuery()
-        If objConnection.State = ConnectionState.Open Then objConnection.Close()
+        EseguiComando(Connessione(), "UPDATE MerceOrdinata SET Consegnata='SI',DataConsegna=@p0 WHERE ID=@p1", Date.Today, DataGridView1.CurrentRow.Tag)
         riempimerce()
         Exit Sub
 errore:
