@@ -620,15 +620,8 @@ Public Class Clienti
                                            Dim pulsanti As ToolStripItemCollection = f.Controls.OfType(Of ToolStrip)().Single().Items
                                            pulsanti("Stampa").PerformClick()
                                            pulsanti("Chiudi").PerformClick()
-                                       ElseIf f.Modal AndAlso f.GetType().Assembly Is GetType(Form).Assembly AndAlso f.GetType().Name <> "MessageBoxForm" Then
-                                           ' A file dialog with file types opens the file named in it with its
-                                           ' own Open button (Mono's answers Cancel to a bare OK).
-                                           Dim apri As Button = f.Controls.OfType(Of Button)().FirstOrDefault(Function(b) b.Text = "Open")
-                                           If apri IsNot Nothing AndAlso f.Controls.OfType(Of ComboBox)().First().Text <> "" Then
-                                               apri.PerformClick()
-                                           Else
-                                               f.DialogResult = DialogResult.OK
-                                           End If
+                                       ElseIf f.GetType().Name = "DialogForm" Then
+                                           RispondiDialogo(f)
                                        End If
                                    Next
                                End Sub

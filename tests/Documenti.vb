@@ -545,14 +545,7 @@ Public Class Documenti
     ' The cups-pdf printer set up to write its PDFs in a fresh folder, which is returned, once the
     ' jobs still queued (the copies an earlier test printed) have gone out (a minute at most).
     Private Shared Function Stampante() As String
-        For i As Integer = 1 To 300
-            Using p As Process = Process.Start(New ProcessStartInfo("lpstat", "-o") With {.UseShellExecute = False, .RedirectStandardOutput = True})
-                Dim coda As String = p.StandardOutput.ReadToEnd()
-                p.WaitForExit()
-                If coda.Trim() = "" Then Exit For
-            End Using
-            Thread.Sleep(200)
-        Next
+        CodaVuota()
         Dim cartella As String = Path.Combine(Application.StartupPath, "Stampe")
         If Directory.Exists(cartella) Then Directory.Delete(cartella, True)
         EseguiStub("print", "setup", """" & cartella & """")

@@ -570,12 +570,7 @@ Public Class FatturePA
                                    For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
                                        If f.GetType().Name <> "DialogForm" OrElse Not f.Visible Then Continue For
                                        Dim apri As Button = f.Controls.OfType(Of Button).FirstOrDefault(Function(b) b.Text = "Open")
-                                       If apri Is Nothing Then
-                                           f.DialogResult = DialogResult.OK
-                                       Else
-                                           f.Controls.OfType(Of ComboBox).First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = file()
-                                           apri.PerformClick()
-                                       End If
+                                       RispondiDialogo(f, If(apri Is Nothing, Nothing, file()))
                                    Next
                                End Sub
         timer.Start()

@@ -186,7 +186,7 @@ Public Class Listini
                                            f.Controls.OfType(Of TextBox).First().Text = valore
                                            f.DialogResult = DialogResult.OK
                                        ElseIf f.GetType().FullName.EndsWith("DialogForm") Then
-                                           CType(f.AcceptButton, Button).PerformClick()
+                                           RispondiDialogo(f)
                                        End If
                                    Next
                                End Sub

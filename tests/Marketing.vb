@@ -365,7 +365,7 @@ Public Class Marketing
             Dim timer As New Timer With {.Interval = 100}
             AddHandler timer.Tick, Sub()
                                        For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
-                                           If f.GetType().Name = "DialogForm" AndAlso f.Visible Then f.DialogResult = DialogResult.OK
+                                           If f.GetType().Name = "DialogForm" AndAlso f.Visible Then RispondiDialogo(f)
                                        Next
                                    End Sub
             timer.Start()

@@ -265,11 +265,10 @@ Public Class Oculista
                                    For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
                                        If Not f.Visible OrElse Not f.Modal OrElse f.GetType().Name = "MessageBoxForm" Then Continue For
                                        Dim apri As Button = f.Controls.OfType(Of Button).FirstOrDefault(Function(b) b.Text = "Open")
-                                       If file Is Nothing OrElse apri Is Nothing Then
-                                           f.DialogResult = DialogResult.OK
+                                       If f.GetType().Name = "DialogForm" Then
+                                           RispondiDialogo(f, If(apri Is Nothing, Nothing, file))
                                        Else
-                                           f.Controls.OfType(Of ComboBox).First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = file
-                                           apri.PerformClick()
+                                           f.DialogResult = DialogResult.OK
                                        End If
                                    Next
                                End Sub

@@ -1,11 +1,12 @@
 Imports System.ComponentModel
 Imports System.IO
 Imports System.Reflection
-Imports System.Text
+Imports System.Runtime.InteropServices
 Imports NUnit.Framework
 
 ' What the tests share to drive the programs: their default forms, controls and handlers reached by name,
-' the message boxes answered, the databases made from the schemas with sqlite3, the stand-ins' scripts.
+' the message boxes and dialogs answered, the databases made from the schemas and read in this process
+' through SQLite's own library, the stand-ins' scripts.
 ' The runner is started from the test output folder, so Application.StartupPath is that folder.
 Friend Module Programma
 
@@ -199,7 +200,7 @@ Friend Module Programma
     ' The database nome.mdb beside the program, made anew from nome.sql beside the sources.
     Sub CreaDatabase(ByVal nome As String)
         File.Delete(Path.Combine(Application.StartupPath, nome & ".mdb"))
-        Sqlite(nome & ".mdb", ".read '" & Radice("002_Standard", "src", nome & ".sql") & "'")
+        Sqlite(nome & ".mdb", File.ReadAllText(Radice("002_Standard", "src", nome & ".sql")))
     End Sub
 
     ' SQL run on the remote database of the MySQL mode (contabilita on the MariaDB of the tests).
@@ -236,16 +237,44 @@ Friend Module Programma
         Return If(remoto, MySqlLeggi(sql), Sqlite("Database.mdb", sql))
     End Function
 
-    ' sqlite3 run on the database db beside the program; its output, trimmed.
+    ' The statements of comando run in turn on the database db beside the program, in this process through
+    ' SQLite's library (the one Mono.Data.Sqlite uses): the rows they give as the sqlite3 shell prints them,
+    ' a line each, the columns' text joined by |, trimmed. A statement that fails fails the test.
     Function Sqlite(ByVal db As String, ByVal comando As String) As String
-        Dim info As New ProcessStartInfo("sqlite3", """" & Path.Combine(Application.StartupPath, db) & """ """ & comando & """") With {
-            .UseShellExecute = False, .RedirectStandardOutput = True, .StandardOutputEncoding = Encoding.UTF8}
-        Using p As Process = Process.Start(info)
-            Sqlite = p.StandardOutput.ReadToEnd().Trim()
-            p.WaitForExit()
-            Assert.AreEqual(0, p.ExitCode, comando)
-        End Using
+        Dim cn As IntPtr, istruzione As IntPtr, resto As IntPtr
+        Dim righe As New List(Of String)
+        Assert.AreEqual(0, sqlite3_open(Text.Encoding.UTF8.GetBytes(Path.Combine(Application.StartupPath, db) & vbNullChar), cn), db)
+        Dim testo As IntPtr = Marshal.StringToHGlobalUni(comando)
+        Try
+            sqlite3_busy_timeout(cn, 10000)
+            resto = testo
+            While Marshal.ReadInt16(resto) <> 0
+                Assert.AreEqual(0, sqlite3_prepare16_v2(cn, resto, -1, istruzione, resto), Marshal.PtrToStringUni(sqlite3_errmsg16(cn)) & ": " & comando)
+                If istruzione = IntPtr.Zero Then Continue While
+                Dim esito As Integer = sqlite3_step(istruzione)
+                While esito = 100
+                    righe.Add(String.Join("|", Enumerable.Range(0, sqlite3_column_count(istruzione)).Select(Function(c) Marshal.PtrToStringUni(sqlite3_column_text16(istruzione, c)))))
+                    esito = sqlite3_step(istruzione)
+                End While
+                sqlite3_finalize(istruzione)
+                Assert.AreEqual(101, esito, Marshal.PtrToStringUni(sqlite3_errmsg16(cn)) & ": " & comando)
+            End While
+        Finally
+            Marshal.FreeHGlobal(testo)
+            sqlite3_close(cn)
+        End Try
+        Return String.Join(vbLf, righe).Trim()
     End Function
+
+    Private Declare Function sqlite3_open Lib "sqlite3" (ByVal nome As Byte(), ByRef cn As IntPtr) As Integer
+    Private Declare Function sqlite3_busy_timeout Lib "sqlite3" (ByVal cn As IntPtr, ByVal ms As Integer) As Integer
+    Private Declare Function sqlite3_prepare16_v2 Lib "sqlite3" (ByVal cn As IntPtr, ByVal testo As IntPtr, ByVal byte_ As Integer, ByRef istruzione As IntPtr, ByRef resto As IntPtr) As Integer
+    Private Declare Function sqlite3_step Lib "sqlite3" (ByVal istruzione As IntPtr) As Integer
+    Private Declare Function sqlite3_column_count Lib "sqlite3" (ByVal istruzione As IntPtr) As Integer
+    Private Declare Function sqlite3_column_text16 Lib "sqlite3" (ByVal istruzione As IntPtr, ByVal colonna As Integer) As IntPtr
+    Private Declare Function sqlite3_finalize Lib "sqlite3" (ByVal istruzione As IntPtr) As Integer
+    Private Declare Function sqlite3_errmsg16 Lib "sqlite3" (ByVal cn As IntPtr) As IntPtr
+    Private Declare Function sqlite3_close Lib "sqlite3" (ByVal cn As IntPtr) As Integer
 
     ' What stampa prints, as PDF files: the cups-pdf printer (stubs/print/setup) set to write in a fresh
     ' folder once the jobs still queued have gone out, stampa run with each print preview printed and
@@ -283,16 +312,33 @@ Friend Module Programma
         Return Directory.GetFiles(cartella, "*.pdf", SearchOption.AllDirectories)
     End Function
 
-    ' Waits until the printer's queue (lpstat -o) is empty.
-    Private Sub CodaVuota()
+    ' Waits until the printer's queue is empty (CUPS's active jobs, asked through libcups as lpstat -o asks).
+    Sub CodaVuota()
         For i As Integer = 1 To 300
-            Using p As Process = Process.Start(New ProcessStartInfo("lpstat", "-o") With {.UseShellExecute = False, .RedirectStandardOutput = True})
-                Dim coda As String = p.StandardOutput.ReadToEnd()
-                p.WaitForExit()
-                If coda.Trim() = "" Then Exit Sub
-            End Using
+            Dim lavori As IntPtr
+            Dim quanti As Integer = cupsGetJobs(lavori, Nothing, 0, 0)
+            cupsFreeJobs(quanti, lavori)
+            If quanti = 0 Then Exit Sub
             Threading.Thread.Sleep(200)
         Next
+    End Sub
+
+    <DllImport("libcups")>
+    Private Function cupsGetJobs(ByRef lavori As IntPtr, ByVal stampante As String, ByVal miei As Integer, ByVal quali As Integer) As Integer
+    End Function
+    Private Declare Sub cupsFreeJobs Lib "libcups" (ByVal quanti As Integer, ByVal lavori As IntPtr)
+
+    ' A common dialog of Mono's (a DialogForm) closed with OK, as its OK or Open button closes it, a file
+    ' dialog on file when one is given. A file dialog is closed without its own close path: that waits
+    ' for the thread that draws the pictures of the folder shown, while that thread waits for the form's
+    ' thread, so a folder with pictures in it could hang the tests.
+    Sub RispondiDialogo(ByVal f As Form, Optional ByVal file As String = Nothing)
+        Dim dialogo As Object = GetType(CommonDialog).GetNestedType("DialogForm", BindingFlags.NonPublic).GetField("owner", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f)
+        If TypeOf dialogo Is FileDialog Then
+            If file IsNot Nothing Then CType(dialogo, FileDialog).FileName = file
+            GetType(FileDialog).GetField("disable_form_closed_event", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(dialogo, True)
+        End If
+        f.DialogResult = DialogResult.OK
     End Sub
 
     ' A script of the stand-ins (stubs/cartella/script), run to its end; it must succeed.

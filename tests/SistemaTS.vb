@@ -544,7 +544,7 @@ Public Class SistemaTS
                                            f.Controls.OfType(Of TextBox).Single().Text = Tessera
                                            f.DialogResult = DialogResult.OK
                                        ElseIf f.GetType().FullName.EndsWith("DialogForm") Then
-                                           f.DialogResult = DialogResult.OK
+                                           RispondiDialogo(f)
                                        End If
                                    Next
                                End Sub

@@ -933,12 +933,7 @@ Public Class Utenti
                                    For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
                                        If Not f.Visible OrElse Not f.GetType().Name.EndsWith("DialogForm") Then Continue For
                                        Dim apri As Button = f.Controls.OfType(Of Button).FirstOrDefault(Function(b) b.Text = "Open")
-                                       If file Is Nothing OrElse apri Is Nothing Then
-                                           f.DialogResult = DialogResult.OK
-                                       Else
-                                           f.Controls.OfType(Of ComboBox).First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = file
-                                           apri.PerformClick()
-                                       End If
+                                       RispondiDialogo(f, If(apri Is Nothing, Nothing, file))
                                        RispondiMessaggi(New List(Of String), dopo).Stop()
                                    Next
                                End Sub
