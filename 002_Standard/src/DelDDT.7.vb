@@ -27,8 +27,8 @@ Partial Public Class DelDDT
         If ComboBox9.Text = "Selezionare" Then 'Non viene effettuata alcuna Selezione
         Else                                  'Cerco le fatture dell'anno Selezionato
             ComboBox7.Enabled = True
-            riempinumeri()
             cancellafattura()
+            riempinumeri()
         End If
     End Sub
 

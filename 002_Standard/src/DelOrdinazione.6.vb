@@ -71,8 +71,8 @@ myerror:
         ' The placeholder entry loads nothing.
         If ComboBox9.Text = "Selezionare" Then Exit Sub
         ComboBox7.Enabled = True
-        riempinumeri()
         cancellafattura()
+        riempinumeri()
     End Sub
 
     ''' <summary>

@@ -148,10 +148,8 @@ L0:
         ' Skips the placeholder, which would make CInt(ComboBox9.Text) in riempinumeri fail.
         If ComboBox9.Text <> "Selezionare" Then
             ComboBox7.Enabled = True
-            riempinumeri()
-            ' This runs after riempinumeri, which may already have loaded the first number through
-            ' ComboBox7's handler.
             cancellafattura()
+            riempinumeri()
         End If
     End Sub
 

@@ -113,8 +113,8 @@ ErrorHandler:
             'Do Nothing
         Else
             ComboBox7.Enabled = True
-            Call riempinumeri()
             Call cancellafattura()
+            Call riempinumeri()
         End If
 
     End Sub

@@ -337,8 +337,8 @@ catturaErrore:
 
         If ComboBox9.Text <> "Selezionare" Then
             ComboBox7.Enabled = True
-            riempinumeri()
             cancellafattura()
+            riempinumeri()
         End If
 
     End Sub

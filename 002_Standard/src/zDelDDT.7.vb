@@ -113,10 +113,9 @@ errorHandler:
         If ComboBox9.Text <> "Selezionare" Then
             ComboBox7.Enabled = True
             ' With ComboBox9 enabled, riempinumeri sets ComboBox7.SelectedIndex to 0, which raises
-            ' ComboBox7_SelectedIndexChanged and loads that note. cancellafattura runs after that
-            ' load.
-            riempinumeri()
+            ' ComboBox7_SelectedIndexChanged and loads that note, so cancellafattura runs before.
             cancellafattura()
+            riempinumeri()
         End If
     End Sub
 

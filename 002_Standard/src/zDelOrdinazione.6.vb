@@ -111,8 +111,8 @@ errorHandler:
         ' "Selezionare" is the prompt text. Nothing is queried until a real month is chosen.
         If ComboBox9.Text <> "Selezionare" Then
             ComboBox7.Enabled = True
-            riempinumeri()
             cancellafattura()
+            riempinumeri()
         End If
     End Sub
 

@@ -140,8 +140,8 @@ ErrorHandler:
         If ComboBox9.Text <> "Selezionare" Then
 
             ComboBox7.Enabled = True
-            riempinumeri()
             cancellafattura()
+            riempinumeri()
         End If
     End Sub
 

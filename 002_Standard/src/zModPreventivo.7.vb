@@ -82,8 +82,8 @@ errhand:
     End Sub
 
     ''' <summary>
-    ''' The current quote is cleared before the number list is refilled, and cleared again
-    ''' afterwards because refilling can select a new quote.
+    ''' The current quote is cleared before the number list is refilled, as refilling selects
+    ''' and loads the first quote.
     ''' </summary>
     Private Sub ComboBox9_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox9.SelectedIndexChanged
         If ComboBox7.Enabled = True Then
@@ -91,8 +91,8 @@ errhand:
         End If
         If ComboBox9.Text <> "Selezionare" Then
             ComboBox7.Enabled = True
-            riempinumeri()
             cancellafattura()
+            riempinumeri()
         End If
     End Sub
 

@@ -390,12 +390,8 @@ Errore:
 
         If ComboBox9.Text <> "Selezionare" Then
             ComboBox7.Enabled = True
-            riempinumeri()
-
-
-            ' Runs again after riempinumeri, so it comes after any load triggered by that
-            ' automatic first selection.
             cancellafattura()
+            riempinumeri()
 
         End If
     End Sub
