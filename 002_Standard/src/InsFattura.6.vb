@@ -212,7 +212,7 @@ Partial Public Class InsFattura
 
         ID = ""
         Price = ""
-        If Immediata = 0 Then
+        If Immediata = 0 And ComboBox1.SelectedIndex <> -1 Then
             ID = CLIENTE(ComboBox1.SelectedIndex)
         Else
             ID = 0
@@ -278,7 +278,6 @@ Partial Public Class InsFattura
             If ID = 0 Then
                 MsgBox("La fattura sarà emessa con i dati visualizzati.", MsgBoxStyle.Exclamation)
             End If
-            ComboBox1.Text = ComboBox1.Text.Replace("'", "''")
             TextBox8.Text = TextBox8.Text.Replace("'", "''")
             TextBox3.Text = TextBox3.Text.Replace("'", "''")
             TextBox4.Text = TextBox4.Text.Replace("'", "''")
@@ -307,7 +306,6 @@ Partial Public Class InsFattura
             Dim Mydatareader3A As OleDbDataAdapter
             Mycommand3A = New OleDbCommand(MySQL, Me.objConnection)
             Mydatareader3A = Mycommand3A.ExecuteScalar
-            ComboBox1.Text = ComboBox1.Text.Replace("''", "'")
             TextBox8.Text = TextBox8.Text.Replace("''", "'")
             TextBox3.Text = TextBox3.Text.Replace("''", "'")
             TextBox4.Text = TextBox4.Text.Replace("''", "'")

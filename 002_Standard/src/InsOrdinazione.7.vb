@@ -107,7 +107,7 @@ Partial Public Class InsOrdinazione
         command1000.Parameters.AddWithValue("@IVA4", Principale.IVA4.Text)
         adapteriva = command1000.ExecuteScalar()
         Dim cercatipocliente As String = ""
-        If Immediata = 0 Then cercatipocliente = CLIENTE(ComboBox1.SelectedIndex) Else cercatipocliente = 0
+        If Immediata = 0 And ComboBox1.SelectedIndex <> -1 Then cercatipocliente = CLIENTE(ComboBox1.SelectedIndex) Else cercatipocliente = 0
         query = "SELECT count(*) FROM Fornitori WHERE ID=" & cercatipocliente & ""
         Dim command10 As OleDbCommand
         command10 = New OleDbCommand(query, objConnection)
@@ -160,7 +160,6 @@ Partial Public Class InsOrdinazione
             adapter72 = command72.ExecuteScalar
         Else
             If cercatipocliente = 0 Then MsgBox("I Dati del Fornitore sono stati rimossi dal DataBase!" & Chr(13) & "L'Ordinazione sarà emessa con i dati visualizzati.", MsgBoxStyle.Exclamation)
-            ComboBox1.Text = ComboBox1.Text.Replace("'", "''")
             TextBox8.Text = TextBox8.Text.Replace("'", "''")
             TextBox3.Text = TextBox3.Text.Replace("'", "''")
             TextBox4.Text = TextBox4.Text.Replace("'", "''")
@@ -180,7 +179,6 @@ Partial Public Class InsOrdinazione
             Dim adapter56 As OleDbDataAdapter
             command56 = New OleDbCommand(query, objConnection)
             adapter56 = command56.ExecuteScalar()
-            ComboBox1.Text = ComboBox1.Text.Replace("''", "'")
             TextBox8.Text = TextBox8.Text.Replace("''", "'")
             TextBox3.Text = TextBox3.Text.Replace("''", "'")
             TextBox4.Text = TextBox4.Text.Replace("''", "'")

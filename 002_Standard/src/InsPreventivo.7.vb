@@ -171,7 +171,7 @@ Partial Public Class InsPreventivo
         NDTU = comand8.ExecuteScalar()
         'CONTROLLA SE VA VERSO UN CLIENTE ANAGRAFICO O NON ANAGRAFICO
         Dim codcliente As String = ""
-        If Immediata = 0 Then
+        If Immediata = 0 And ComboBox1.SelectedIndex <> -1 Then
             codcliente = CLIENTE(ComboBox1.SelectedIndex)
         Else
             codcliente = 0
@@ -233,7 +233,6 @@ Partial Public Class InsPreventivo
                        Chr(13) & "La fattura sarà emessa con i dati visualizzati.", MsgBoxStyle.Exclamation)
             End If
 
-            ComboBox1.Text = ComboBox1.Text.Replace("'", "''")
             TextBox8.Text = TextBox8.Text.Replace("'", "''")
             TextBox3.Text = TextBox3.Text.Replace("'", "''")
             TextBox4.Text = TextBox4.Text.Replace("'", "''")
@@ -259,7 +258,6 @@ Partial Public Class InsPreventivo
             comand5 = New OleDbCommand(ssql, objConnection)
             assegno = comand5.ExecuteScalar()
 
-            ComboBox1.Text = ComboBox1.Text.Replace("''", "'")
             TextBox8.Text = TextBox8.Text.Replace("''", "'")
             TextBox3.Text = TextBox3.Text.Replace("''", "'")
             TextBox4.Text = TextBox4.Text.Replace("''", "'")

@@ -144,7 +144,7 @@ Partial Public Class InsRicevutaFiscale
         '-Cerco cliente esistente
 
         Dim ClienteID As String = ""
-        If Immediata = 0 Then
+        If Immediata = 0 And ComboBox1.SelectedIndex <> -1 Then
             ClienteID = CLIENTE(ComboBox1.SelectedIndex)
         Else
             ClienteID = 0
@@ -202,7 +202,6 @@ Partial Public Class InsRicevutaFiscale
             If ClienteID <> 0 Then
                 MsgBox("I Dati del Cliente sono stati rimossi dal DataBase!" & Chr(13) & "La Ricevuta Fiscale sarà emessa con i dati visualizzati.", MsgBoxStyle.Exclamation)
             End If
-            ComboBox1.Text = ComboBox1.Text.Replace("'", "''")
             TextBox8.Text = TextBox8.Text.Replace("'", "''")
             TextBox3.Text = TextBox3.Text.Replace("'", "''")
             TextBox4.Text = TextBox4.Text.Replace("'", "''")
@@ -231,7 +230,6 @@ Partial Public Class InsRicevutaFiscale
 
             Dim dtrCliFatt As OleDbDataAdapter = cmdF.ExecuteScalar
 
-            ComboBox1.Text = ComboBox1.Text.Replace("''", "'")
             TextBox8.Text = TextBox8.Text.Replace("''", "'")
             TextBox3.Text = TextBox3.Text.Replace("''", "'")
             TextBox4.Text = TextBox4.Text.Replace("''", "'")
