@@ -475,7 +475,7 @@ ErrorHandler:
         ' ResProvincia), or as the boxes show it when the supplier is no longer there.
         Dim Fornitore() As String = {TextBox20.Text, TextBox19.Text, TextBox21.Text, TextBox4.Text, TextBox5.Text, TextBox7.Text, TextBox3.Text, TextBox8.Text, TextBox9.Text, TextBox18.Text, TextBox22.Text}
         cmd = New OleDbCommand("SELECT * FROM Fornitori WHERE ID=?", objConnection)
-        cmd.Parameters.AddWithValue("@ID", CLIENTE(ComboBox1.SelectedIndex))
+        cmd.Parameters.AddWithValue("@ID", If(ComboBox1.SelectedIndex = -1, 0, CLIENTE(ComboBox1.SelectedIndex)))
         rs = cmd.ExecuteReader
         If rs.Read() Then
             Dim Colonne() As Integer = {1, 2, 3, 8, 9, 10, 7, 17, 4, 11, 31}

@@ -161,7 +161,7 @@ Partial Public Class zInsDDT
 
         ' CLIENTE is indexed in step with the ComboBox1 items. Button2 sets Immediata to 1 before
         ' calling this, which makes Scel 0.
-        If Immediata = 0 Then
+        If Immediata = 0 And ComboBox1.SelectedIndex <> -1 Then
             Scel = CLIENTE(ComboBox1.SelectedIndex)
         Else
             Scel = 0

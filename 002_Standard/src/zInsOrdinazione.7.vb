@@ -156,9 +156,7 @@ Partial Public Class zInsOrdinazione
         Dim ClienteDaUtilizzare As String
         ClienteDaUtilizzare = ""
 
-        ' This needs a valid selection. With SelectedIndex -1, indexing CLIENTE raises an error
-        ' and the handler runs.
-        If Immediata = 0 Then
+        If Immediata = 0 And ComboBox1.SelectedIndex <> -1 Then
             ClienteDaUtilizzare = CLIENTE(ComboBox1.SelectedIndex)
         Else
             ClienteDaUtilizzare = 0

@@ -139,7 +139,7 @@ Partial Public Class zInsPreventivo
         Dim IDCliente As String = ""
         ' With Immediata = 1 the ID is 0. Unless Anagrafica has a row with ID 0, the count is 0
         ' and the else branch inserts the values typed in the text boxes.
-        If Immediata = 0 Then
+        If Immediata = 0 And ComboBox1.SelectedIndex <> -1 Then
             IDCliente = CLIENTE(ComboBox1.SelectedIndex)
         Else
             IDCliente = 0
