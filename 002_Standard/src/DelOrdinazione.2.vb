@@ -39,6 +39,7 @@ Partial Public Class DelOrdinazione
     Private Sub riempidaticlienti()
         ' Any failure below jumps to Chiudi, where it is shown and appended to Error.log.
         On Error GoTo chiudi
+        If ComboBox8.SelectedIndex = -1 Then Exit Sub
 
         'Dichiaro Variabili del DB
         If objConnection.State = ConnectionState.Closed Then

@@ -81,6 +81,7 @@ errHand:
     End Sub
     Private Sub riempidaticlienti()
         On Error GoTo errHand
+        If ComboBox8.SelectedIndex = -1 Then Exit Sub
 
         If (objConnection.State = ConnectionState.Closed) Then objConnection.Open()
         Dim Query As String

@@ -37,6 +37,7 @@ Partial Public Class zDelOrdinazione
         ' Any runtime error jumps to Exception1, which shows a message and appends a line to
         ' Error.log in the startup folder.
         On Error GoTo Exception1
+        If ComboBox8.SelectedIndex = -1 Then Exit Sub
         If objConnectionbis.State = ConnectionState.Closed Then
             objConnectionbis.Open()
         End If
@@ -47,8 +48,7 @@ Partial Public Class zDelOrdinazione
         Dim mySQLreader, mySQLreader2, mySQLreader3 As MySqlDataReader
         Dim StoFatturando As Integer
 
-        ' CLIENTE must hold supplier IDs in the same order as the ComboBox8 items; no selection
-        ' (-1) raises an error that goes to Exception1.
+        ' CLIENTE must hold supplier IDs in the same order as the ComboBox8 items.
         sql = "SELECT * FROM Fornitori WHERE ID=" & CLIENTE(ComboBox8.SelectedIndex) & ""
         mySQLcommand = New MySqlCommand(sql, objConnectionbis)
         mySQLreader = mySQLcommand.ExecuteReader

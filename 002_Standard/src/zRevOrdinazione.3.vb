@@ -53,6 +53,7 @@ Err_:
         Dim IDOrd As Integer
         Dim Rec, Rec1 As MySql.Data.MySqlClient.MySqlDataReader
         Dim Cmd, Cmd1 As MySql.Data.MySqlClient.MySqlCommand
+        If ComboBox8.SelectedIndex = -1 Then Exit Sub
         If objConnectionbis.State = ConnectionState.Closed Then objConnectionbis.Open()
 
         ' The selected combo index is used directly as the CLIENTE index. This relies on ComboBox8
