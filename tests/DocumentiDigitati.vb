@@ -18,7 +18,7 @@ Public Class DocumentiDigitati
         Ordinazioni(True)
     End Sub
 
-    ' The typed suppliers' orders are listed, and Revisiona and Cancella open them.
+    ' The typed suppliers' orders are listed, Revisiona and Cancella open them, and Revisiona saves one.
     Private Shared Sub Ordinazioni(ByVal remota As Boolean)
         Prova(remota, Sub(principale, messaggi)
                           Emetti(principale, "NuovaOrdinazioneToolStripMenuItem", If(remota, "zInsOrdinazione", "InsOrdinazione"), True)
@@ -33,6 +33,10 @@ Public Class DocumentiDigitati
                                   Scegli(documento, "ComboBox7", numero)
                                   Assert.AreEqual({"Bianchi", "", "Gialli"}(numero), Casella(documento, "TextBox19").Text)
                               Next
+                              If voce(1) = "RevOrdinazione" Then
+                                  Scegli(documento, "ComboBox7", 1)
+                                  CType(Casella(documento, "Button6"), Button).PerformClick() ' MODIFICA, the typed supplier's order saved
+                              End If
                           Next
                       End Sub)
         Letti(remota, "Ordinazione", "Ordinazioni")

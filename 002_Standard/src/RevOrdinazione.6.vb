@@ -192,7 +192,7 @@ Partial Public Class RevOrdinazione
         Intestazione = New Data.OleDb.OleDbCommand(Query, objConnection)
         DT = Intestazione.ExecuteScalar
 
-        Query = "SELECT count(*) FROM Fornitori WHERE ID=" & CLIENTE(ComboBox8.SelectedIndex) & ""
+        Query = "SELECT count(*) FROM Fornitori WHERE ID=" & If(ComboBox8.SelectedIndex = -1, 0, CLIENTE(ComboBox8.SelectedIndex)) & ""
         SicurezzaEse = New Data.OleDb.OleDbCommand(Query, objConnection)
         esato11 = SicurezzaEse.ExecuteReader()
         esato11.Read()

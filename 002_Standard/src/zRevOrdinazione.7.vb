@@ -166,7 +166,7 @@ Partial Public Class zRevOrdinazione
 
         'DATI CLIENTE
         'controllo cliente
-        sSelect = "SELECT count(*) FROM Fornitori WHERE ID=" & CLIENTE(ComboBox8.SelectedIndex) & ""
+        sSelect = "SELECT count(*) FROM Fornitori WHERE ID=" & If(ComboBox8.SelectedIndex = -1, 0, CLIENTE(ComboBox8.SelectedIndex)) & ""
         Dim ComandoC As New MySqlCommand(sSelect, objConnection)
         Dim ReaderC As MySqlDataReader
         ReaderC = ComandoC.ExecuteReader
