@@ -266,8 +266,8 @@ Err_:
     End Sub
 
     ''' <summary>
-    ''' Copies the selected note into the shared InsFattura form. DataGridView2 gets four rows, one
-    ''' per FIVA bucket, and DataGridView3 gets one totals row.
+    ''' Copies the selected note into the shared InsFattura form, whose DataGridView2 holds four rows,
+    ''' one per FIVA bucket, and DataGridView3 one totals row.
     ''' </summary>
     Private Sub DaDDTaFattura()
         InsFattura.MdiParent = Principale
@@ -287,8 +287,6 @@ Err_:
 
         Dim righeaggiunte As Integer = DataGridView1.RowCount
         InsFattura.DataGridView1.Rows.Add(righeaggiunte)
-        InsFattura.DataGridView2.Rows.Add(4)
-        InsFattura.DataGridView3.Rows.Add(1)
 
 
         ' Cells 0 to 8 are copied as they are. Cell 9 repeats source cell 4.
@@ -320,16 +318,16 @@ Err_:
                     iFiva = FIVA4
             End Select
 
-            InsFattura.DataGridView2.Rows(regddt).Cells(0).Value = (InsFattura.DataGridView2.Rows(regddt).Cells(0).Value + InsFattura.DataGridView1.Rows(InsFattura.DataGridView1.Rows.Count - 1).Cells(5).Value) * 1
+            InsFattura.DataGridView2.Rows(regddt).Cells(0).Value = (InsFattura.DataGridView2.Rows(regddt).Cells(0).Value + InsFattura.DataGridView1.Rows(i).Cells(5).Value) * 1
             ' "* 1" turns the cell text into a number, so + adds instead of joining. A running 5
             ' plus a cell holding "10" gives 15, not "510".
-            InsFattura.DataGridView2.Rows(regddt).Cells(2).Value = InsFattura.DataGridView2.Rows(regddt).Cells(2).Value + (InsFattura.DataGridView1.Rows(InsFattura.DataGridView1.Rows.Count - 1).Cells(7).Value * 1)
-            InsFattura.DataGridView2.Rows(regddt).Cells(3).Value = (InsFattura.DataGridView2.Rows(regddt).Cells(3).Value + InsFattura.DataGridView1.Rows(InsFattura.DataGridView1.Rows.Count - 1).Cells(8).Value) * 1
+            InsFattura.DataGridView2.Rows(regddt).Cells(2).Value = InsFattura.DataGridView2.Rows(regddt).Cells(2).Value + (InsFattura.DataGridView1.Rows(i).Cells(7).Value * 1)
+            InsFattura.DataGridView2.Rows(regddt).Cells(3).Value = (InsFattura.DataGridView2.Rows(regddt).Cells(3).Value + InsFattura.DataGridView1.Rows(i).Cells(8).Value) * 1
 
             ' Row 0 of DataGridView3 accumulates the same cells 7 and 8 as the buckets, across all
             ' of them.
-            InsFattura.DataGridView3.Rows(0).Cells(0).Value = InsFattura.DataGridView3.Rows(0).Cells(0).Value + (InsFattura.DataGridView1.Rows(InsFattura.DataGridView1.Rows.Count - 1).Cells(7).Value * 1)
-            InsFattura.DataGridView3.Rows(0).Cells(1).Value = InsFattura.DataGridView3.Rows(0).Cells(1).Value + (InsFattura.DataGridView1.Rows(InsFattura.DataGridView1.Rows.Count - 1).Cells(8).Value * 1)
+            InsFattura.DataGridView3.Rows(0).Cells(0).Value = InsFattura.DataGridView3.Rows(0).Cells(0).Value + (InsFattura.DataGridView1.Rows(i).Cells(7).Value * 1)
+            InsFattura.DataGridView3.Rows(0).Cells(1).Value = InsFattura.DataGridView3.Rows(0).Cells(1).Value + (InsFattura.DataGridView1.Rows(i).Cells(8).Value * 1)
 
         Next
 

@@ -26,9 +26,6 @@ Partial Public Class zVisualDDT
         ' Rows.Add(count) throws when count is below 1, so an empty delivery-note grid stops here.
         ' Otherwise the loop below finds rows 0 to num-1 in place.
         zInsFattura.DataGridView1.Rows.Add(num) 'Add riga in Vendite
-        ' One row per VAT rate, indexed 0 to 3 to match the Select Case below.
-        zInsFattura.DataGridView2.Rows.Add(4) 'Add riga in IVA
-        zInsFattura.DataGridView3.Rows.Add(1) 'Add riga in totali
 
         Dim IvaPoint As Integer 'Index delle righe IVA
         Dim IvaPercent As Integer 'Valore delle IVA
@@ -63,11 +60,11 @@ Partial Public Class zVisualDDT
                     IvaPoint = 3
                     IvaPercent = FIVA4
             End Select
-            zInsFattura.DataGridView2.Rows(IvaPoint).Cells(0).Value = (zInsFattura.DataGridView2.Rows(IvaPoint).Cells(0).Value + zInsFattura.DataGridView1.Rows(zInsFattura.DataGridView1.Rows.Count - 1).Cells(5).Value) * 1 'Impochile
-            zInsFattura.DataGridView2.Rows(IvaPoint).Cells(2).Value = zInsFattura.DataGridView2.Rows(IvaPoint).Cells(2).Value + (zInsFattura.DataGridView1.Rows(zInsFattura.DataGridView1.Rows.Count - 1).Cells(7).Value * 1) 'Ammontare IVA
-            zInsFattura.DataGridView2.Rows(IvaPoint).Cells(3).Value = (zInsFattura.DataGridView2.Rows(IvaPoint).Cells(3).Value + zInsFattura.DataGridView1.Rows(zInsFattura.DataGridView1.Rows.Count - 1).Cells(8).Value) * 1 'Imponibile + IVA
-            zInsFattura.DataGridView3.Rows(0).Cells(0).Value = zInsFattura.DataGridView3.Rows(0).Cells(0).Value + (zInsFattura.DataGridView1.Rows(zInsFattura.DataGridView1.Rows.Count - 1).Cells(7).Value * 1) 'Tot. IVA
-            zInsFattura.DataGridView3.Rows(0).Cells(1).Value = zInsFattura.DataGridView3.Rows(0).Cells(1).Value + (zInsFattura.DataGridView1.Rows(zInsFattura.DataGridView1.Rows.Count - 1).Cells(8).Value * 1) 'Totale Fattura
+            zInsFattura.DataGridView2.Rows(IvaPoint).Cells(0).Value = (zInsFattura.DataGridView2.Rows(IvaPoint).Cells(0).Value + zInsFattura.DataGridView1.Rows(i).Cells(5).Value) * 1 'Impochile
+            zInsFattura.DataGridView2.Rows(IvaPoint).Cells(2).Value = zInsFattura.DataGridView2.Rows(IvaPoint).Cells(2).Value + (zInsFattura.DataGridView1.Rows(i).Cells(7).Value * 1) 'Ammontare IVA
+            zInsFattura.DataGridView2.Rows(IvaPoint).Cells(3).Value = (zInsFattura.DataGridView2.Rows(IvaPoint).Cells(3).Value + zInsFattura.DataGridView1.Rows(i).Cells(8).Value) * 1 'Imponibile + IVA
+            zInsFattura.DataGridView3.Rows(0).Cells(0).Value = zInsFattura.DataGridView3.Rows(0).Cells(0).Value + (zInsFattura.DataGridView1.Rows(i).Cells(7).Value * 1) 'Tot. IVA
+            zInsFattura.DataGridView3.Rows(0).Cells(1).Value = zInsFattura.DataGridView3.Rows(0).Cells(1).Value + (zInsFattura.DataGridView1.Rows(i).Cells(8).Value * 1) 'Totale Fattura
         Next
         'FINE CICLO PER TRASFERIMENTO RIGHE DELLA GRIGLIA
         MsgBox("Dati trasportati da DDT a FATTURA." & Chr(13) & "Modificare manualmente, se necessario, le singole righe" & Chr(13) & "ed inserire i dati relativi alla fatturazione.", MsgBoxStyle.Information)
