@@ -323,13 +323,8 @@ ErrHandler:
         thisReaderFatture = objCmdFatture.ExecuteReader
         thisReaderFatture.Read()
         contarigheproforma = thisReaderFatture.Item(0)
-        ' Rows.Add(n) adds n rows at once. With zero line items it throws, so ErrHandler runs and
-        ' the summary rows are not added.
+        ' Rows.Add(n) adds n rows at once. With zero line items it throws, so ErrHandler runs.
         DataGridView1.Rows.Add(contarigheproforma)                             'gestione datagrid campo Qta
-        ' One summary row per VAT bucket: 0 exempt or unknown, 1 = 4%, 2 = 10%, 3 = 20%.
-        ' DataGridView3 gets a single totals row.
-        DataGridView2.Rows.Add(4)                                               'gestione datagrid riepilogo iva
-        DataGridView3.Rows.Add(1)
         thisReaderFatture.Close()
 
         str = "SELECT * FROM ContenutoDDT WHERE Fattura=" & NumProforma & ""

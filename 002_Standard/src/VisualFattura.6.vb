@@ -287,10 +287,6 @@ Err_:
         Dim ivanormale, prezzoL, prezzoN As Double
         If numc > 0 Then
             DataGridView1.Rows.Add(numc)
-            ' Adds one summary row per rate slot and one totals row, only when the invoice has
-            ' lines.
-            DataGridView2.Rows.Add(4)
-            DataGridView3.Rows.Add(1)
             ' SELECT * is read by position, so column order matters: 4 is the quantity, 9 the unit
             ' price, 6 the rate as a fraction, 7 an amount taken off the line.
             strsql = "SELECT * FROM ContenutoFattura WHERE Fattura=" & num & ""

@@ -254,12 +254,9 @@ Gestione:
 
         record5.Close()
 
-        ' With no lines, no rows are added to any grid, including the four VAT rows of
-        ' DataGridView2.
+        ' With no lines, no rows are added.
         If rigatotale > 0 Then
             DataGridView1.Rows.Add(rigatotale)
-            DataGridView2.Rows.Add(4)
-            DataGridView3.Rows.Add(1)
 
             Query7 = "SELECT * FROM ContenutoFatturaR WHERE Fattura=" & IDF & ""
             cmd8 = New OleDb.OleDbCommand(Query7, objConnection)

@@ -285,10 +285,6 @@ L0:
         RIGHE_FATTURA = myReader3(0)
         ' Rows.Add(count) needs a count of at least 1, so an order with no lines adds none.
         If RIGHE_FATTURA > 0 Then DataGridView1.Rows.Add(RIGHE_FATTURA)
-        ' Four rows, one per rate FIVA1 to FIVA4 in that order, and one totals row in
-        ' DataGridView3.
-        DataGridView2.Rows.Add(4)
-        DataGridView3.Rows.Add(1)
         myReader3.Close()
 
 

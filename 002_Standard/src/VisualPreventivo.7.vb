@@ -232,13 +232,8 @@ ERR_Handler:
         DR = c2.ExecuteReader
         DR.Read()
         righe = DR(0)
-        ' Rows.Add with a count of 0 throws, so a quote with no lines jumps to the error handler,
-        ' and DataGridView2 and DataGridView3 get no rows either.
+        ' Rows.Add with a count of 0 throws, so a quote with no lines jumps to the error handler.
         DataGridView1.Rows.Add(righe)
-        ' The totals below write rows 0–3 of DataGridView2 and row 0 of DataGridView3, assuming
-        ' these adds created the rows at those indexes.
-        DataGridView2.Rows.Add(4)
-        DataGridView3.Rows.Add(1)
         DR.Close()
 
         Dim i As Integer

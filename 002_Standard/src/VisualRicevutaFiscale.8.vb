@@ -265,8 +265,6 @@ GESTIONE_ERRORE: '------ INIZIO GESTIONE EVENTUALI ERRORI > VIS FORM NON TRADOTT
             ' Rows.Add(n) appends n rows, so filling from index 0 assumes DataGridView1 was empty
             ' before.
             DataGridView1.Rows.Add(righe)
-            DataGridView2.Rows.Add(4)
-            DataGridView3.Rows.Add(1)
 
 
             ' SELECT * is read by position (fields 2 to 9), so any change in the column order of

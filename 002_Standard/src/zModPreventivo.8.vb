@@ -68,12 +68,9 @@ Partial Public Class zModPreventivo
 
         If conto > 0 Then
 
-            ' Rows.Add(n) appends n rows. The loop below indexes from 0, so the grids must start
-            ' empty. DataGridView2 gets one row per FIVA slot, and DataGridView3 gets a single
-            ' grand-total row.
+            ' Rows.Add(n) appends n rows. The loop below indexes from 0, so the grid must start
+            ' empty.
             DataGridView1.Rows.Add(conto)
-            DataGridView2.Rows.Add(4)
-            DataGridView3.Rows.Add(1)
 
             DaRiEp = "SELECT * FROM ContenutoPreventivo WHERE Fattura=" & CStr(IDFatturaAttuale) & ""
             objCommand2 = New MySqlCommand(DaRiEp, objConnection)

@@ -43,10 +43,6 @@ Partial Public Class zVisualDDT
         myreader1bis.Read()
         numerorighe = myreader1bis(0)
         DataGridView1.Rows.Add(numerorighe)
-        ' DataGridView2 gets one row per VAT band and DataGridView3 one row for the note totals.
-        ' Rows are appended, so the fixed indexes used below assume all three grids start empty.
-        DataGridView2.Rows.Add(4)
-        DataGridView3.Rows.Add(1)
         myreader1bis.Close()
 
         Stringa = "SELECT * FROM ContenutoDDT WHERE Fattura=" & fatt & ""

@@ -333,11 +333,8 @@ errorHandler:
 
         If contafarmaci > 0 Then
 
-            ' Rows are added only when the invoice has lines. DataGridView2 gets one row per rate
-            ' FIVA1..FIVA4 and DataGridView3 one totals row.
+            ' Rows are added only when the invoice has lines.
             DataGridView1.Rows.Add(contafarmaci)
-            DataGridView2.Rows.Add(4)
-            DataGridView3.Rows.Add(1)
 
             strSQL = "SELECT * FROM ContenutoFattura WHERE Fattura=" + IDfattura.ToString + ""
             Dim cmd1 As New MySqlCommand(strSQL, objConnection)

@@ -343,11 +343,8 @@ Errore:
 
         If CONTEGGIO > 0 Then
             ' Lines are written by index into rows 0..CONTEGGIO-1, so DataGridView1 must hold no
-            ' rows before this Add. The VAT and total grids get their rows only when there is at
-            ' least one line.
+            ' rows before this Add.
             DataGridView1.Rows.Add(CONTEGGIO)
-            DataGridView2.Rows.Add(4)
-            DataGridView3.Rows.Add(1)
 
             SqlText = "SELECT * FROM ContenutoFatturaR WHERE Fattura=" & CARICAID & ""
             Mycommand4 = New MySqlCommand(SqlText, objConnection)

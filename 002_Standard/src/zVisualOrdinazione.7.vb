@@ -442,10 +442,7 @@ ErrorHandler:
         conto = dbReader1(0)
 
         ' Rows.Add(count) needs a count of at least 1, so an order with no lines adds none.
-        ' DataGridView2 gets one row per VAT slot, and DataGridView3 a single totals row.
         If conto > 0 Then DataGridView1.Rows.Add(conto)
-        DataGridView2.Rows.Add(4)
-        DataGridView3.Rows.Add(1)
         dbReader1.Close()
 
 

@@ -308,8 +308,6 @@ errHandler:
         ' Rows.Add(count) creates blank rows that the loop then fills by index. A count of zero
         ' makes Rows.Add raise, and control lands in errHandler.
         DataGridView1.Rows.Add(ctotale)
-        DataGridView2.Rows.Add(4)
-        DataGridView3.Rows.Add(1)
         DataReader2.Close()
 
         sQuery = "SELECT * FROM ContenutoPreventivo WHERE Fattura=" & IDF & ""

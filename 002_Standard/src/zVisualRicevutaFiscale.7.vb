@@ -305,11 +305,8 @@ Partial Public Class zVisualRicevutaFiscale
         Dim SC As Double = 0 '' SCONTO 
 
         If contaRigheFattura > 0 Then
-            ' Rows are added only when the receipt has lines: one per line, four VAT summary rows
-            ' matching FIVA1 to FIVA4, and one totals row.
+            ' Rows are added only when the receipt has lines, one per line.
             DataGridView1.Rows.Add(contaRigheFattura)
-            DataGridView2.Rows.Add(4)
-            DataGridView3.Rows.Add(1)
             sql = "SELECT * FROM ContenutoRicevutaFiscale WHERE Fattura=" & CODCONT & ""
             Dim cmd01 As New MySqlCommand(sql, objConnection)
             Dim sqlFV0 As MySqlDataReader
