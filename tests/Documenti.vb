@@ -504,11 +504,11 @@ Public Class Documenti
     End Sub
 
     ' The list form (DataGridView4) shows the one document, number 1 of this year made out to
-    ' destinatario; a click on it loads it: its surname and its two rows.
+    ' destinatario (its last column, Cliente); a click on it loads it: its surname and its two rows.
     Private Shared Sub Elenco(ByVal lista As Form, ByVal destinatario As String)
         Dim griglia As DataGridView = Casella(lista, "DataGridView4")
         Assert.AreEqual(1, griglia.RowCount)
-        Assert.AreEqual(Now.Year & "|1|" & destinatario, String.Join("|", griglia.Rows(0).Cells(0).Value, griglia.Rows(0).Cells(3).Value, griglia.Rows(0).Cells(4).Value))
+        Assert.AreEqual(Now.Year & "|1|" & destinatario, String.Join("|", griglia.Rows(0).Cells(0).Value, griglia.Rows(0).Cells(3).Value, griglia.Rows(0).Cells(griglia.ColumnCount - 1).Value))
         Clicca(griglia, 0)
         Assert.AreEqual(destinatario.Split(" "c)(0), Casella(lista, "TextBox19").Text)
         Assert.AreEqual(2, CType(Casella(lista, "DataGridView1"), DataGridView).RowCount)

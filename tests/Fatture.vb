@@ -226,7 +226,7 @@ Public Class Fatture
         Try
             Dim form As Form = ApriLavoro(principale, remoto, messaggi, DatiSocietari & DueClienti & Tabelle & UnaFattura, "ToolStripMenuItem15", "VisualFattura")
             Dim lista As DataGridView = Casella(form, "DataGridView4")
-            Assert.AreEqual("2025|3|10|1|Verdi Anna", String.Join("|", lista.Rows(0).Cells.Cast(Of DataGridViewCell).Take(5).Select(Function(c) c.Value.ToString().Trim())))
+            Assert.AreEqual("2025|3|10|1||Verdi Anna", String.Join("|", lista.Rows(0).Cells.Cast(Of DataGridViewCell).Select(Function(c) (c.Value & "").Trim())))
             lista.CurrentCell = lista.Rows(0).Cells(0)
             Invoca(lista, "OnMouseClick", New MouseEventArgs(MouseButtons.Left, 1, 10, 30, 0))
             Dim righe As DataGridView = Casella(form, "DataGridView1")

@@ -209,7 +209,7 @@ Err_:
                     Dim objCmdSc4 As OleDbCommand = New OleDbCommand(strsql, objConnection)
                     Dim objDtr3 As OleDbDataReader = objCmdSc4.ExecuteReader
                     objDtr3.Read()
-                    DataGridView4.Rows(counterY).Cells(4).Value = objDtr3.Item(1).ToString & " " & objDtr3.Item(2).ToString & " " & objDtr3.Item(3).ToString
+                    DataGridView4.Rows(counterY).Cells(5).Value = objDtr3.Item(1).ToString & " " & objDtr3.Item(2).ToString & " " & objDtr3.Item(3).ToString
 
 
                     objDtr3.Close()
@@ -217,7 +217,7 @@ Err_:
                     ' When an invoice has no customer row, a placeholder is written with
                     ' Intestazione 'R'. On the next load the count is above zero, so the name cell
                     ' is built from that stored row instead.
-                    DataGridView4.Rows(counterY).Cells(4).Value = "Nessun Dato"
+                    DataGridView4.Rows(counterY).Cells(5).Value = "Nessun Dato"
                     strsql = "INSERT INTO ClienteFattura (Fattura,RagSociale,Cognome,Nome,Via,N,CAP,Città,Piva,CF,Stato,Provincia,Intestazione) VALUES (" & objDtr1.Item(0) & ",'Nessun Dato','','','','','','','','','','','R')"
                     Dim objcmd As OleDbCommand = New OleDbCommand(strsql, objConnection)
                     Dim sda As OleDbDataAdapter = objcmd.ExecuteScalar

@@ -134,9 +134,9 @@ error_:
                 ' The customer cell shows column 1 when column 12 is "R" or when columns 2 and 3
                 ' are both empty. Otherwise it shows columns 2 and 3 joined by a space.
                 If objCmdSelectDatiFattura_VARS.Item(12) = "R" Or (objCmdSelectDatiFattura_VARS.Item(2).ToString = "" And objCmdSelectDatiFattura_VARS.Item(3).ToString = "") Then
-                    DataGridView4.Rows(con).Cells(4).Value = objCmdSelectDatiFattura_VARS.Item(1).ToString
+                    DataGridView4.Rows(con).Cells(5).Value = objCmdSelectDatiFattura_VARS.Item(1).ToString
                 Else
-                    DataGridView4.Rows(con).Cells(4).Value = objCmdSelectDatiFattura_VARS.Item(2).ToString & " " & objCmdSelectDatiFattura_VARS.Item(3).ToString
+                    DataGridView4.Rows(con).Cells(5).Value = objCmdSelectDatiFattura_VARS.Item(2).ToString & " " & objCmdSelectDatiFattura_VARS.Item(3).ToString
                 End If
                 objCmdSelectDatiFattura_VARS.Close()
             Next

@@ -310,13 +310,13 @@ ErrorHandler:
                     ' Invoices flagged "R", or with both item 2 and item 3 empty, show the single
                     ' item 1 value; otherwise item 2 and item 3 are joined with a space.
                     If reader.Item(12) = "R" Or (reader.Item(2).ToString = "" And reader.Item(3).ToString = "") Then
-                        DataGridView4.Rows(i).Cells(4).Value = reader.Item(1).ToString
+                        DataGridView4.Rows(i).Cells(5).Value = reader.Item(1).ToString
                     Else
-                        DataGridView4.Rows(i).Cells(4).Value = reader.Item(2).ToString & " " & reader.Item(3).ToString
+                        DataGridView4.Rows(i).Cells(5).Value = reader.Item(2).ToString & " " & reader.Item(3).ToString
                     End If
                     reader.Close()
                 Else
-                    DataGridView4.Rows(i).Cells(4).Value = "Nessun Dato"
+                    DataGridView4.Rows(i).Cells(5).Value = "Nessun Dato"
                     ' The placeholder is written with 'R' in Intestazione and 'Nessun Dato' as the
                     ' name, so the next load counts it and shows the same text through the "R"
                     ' branch instead of inserting a second row.

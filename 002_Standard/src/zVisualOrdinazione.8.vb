@@ -237,9 +237,9 @@ gestione:
                 ' When column 12 is "R", or columns 2 and 3 are both empty, column 1 is shown.
                 ' Otherwise columns 2 and 3 are shown joined by a space.
                 If CType(Rdr2(12), String) = "R" Or (CType(Rdr2(2), String) = "" And CType(Rdr2(3), String) = "") Then
-                    DataGridView4.Rows(i).Cells(4).Value = CType(Rdr2(1), String)
+                    DataGridView4.Rows(i).Cells(5).Value = CType(Rdr2(1), String)
                 Else
-                    DataGridView4.Rows(i).Cells(4).Value = CType(Rdr2(2), String) & " " & CType(Rdr2(3), String)
+                    DataGridView4.Rows(i).Cells(5).Value = CType(Rdr2(2), String) & " " & CType(Rdr2(3), String)
                 End If
                 Rdr2.Close()
             Next
