@@ -68,13 +68,15 @@ Public Class DocumentiModifica
     End Sub
 
     ' The first year and month of the form's lists picked: number 1 comes selected, and the form
-    ' shows its client (surname and first name as cliente) and its two rows.
+    ' shows its client (surname and first name as cliente), its two rows and the four VAT rows it
+    ' made on opening.
     Private Shared Function Mese(ByVal documento As Form, ByVal cliente As String) As Form
         Scegli(documento, "ComboBox1", 0)
         Scegli(documento, "ComboBox9", 0)
         Assert.AreEqual("1", CType(Casella(documento, "ComboBox7"), ComboBox).Text)
         Assert.AreEqual(cliente.Split("|"c)(0), Casella(documento, "TextBox19").Text)
         Assert.AreEqual(2, CType(Casella(documento, "DataGridView1"), DataGridView).RowCount)
+        Assert.AreEqual(4, CType(Casella(documento, "DataGridView2"), DataGridView).RowCount)
         Return documento
     End Function
 

@@ -298,12 +298,9 @@ ErrorHandler:
         cont10 = myReader10.Item(0)
         myReader10.Close()
         If cont10 > 0 Then
-            ' Rows are appended and then written from index 0, so the grids must be empty when
-            ' this runs. DataGridView2 gets one row per rate bucket (riga 0 to 3), and
-            ' DataGridView3 gets a single row for the overall totals.
+            ' Rows are appended and then written from index 0, so the grid must be empty when
+            ' this runs.
             DataGridView1.Rows.Add(cont10) 'Aggiungo lo stesso numero di righe nella datagrid
-            DataGridView2.Rows.Add(4)
-            DataGridView3.Rows.Add(1)
 
             myselectquery = "SELECT * FROM ContenutoDDT WHERE Fattura=" & NumeroDDT & ""
             Dim mySelectCommand2 As New OleDbCommand(myselectquery, objConnection)

@@ -40,11 +40,7 @@ Partial Public Class DelFattura
         'Select per le scritture del magazzino
 
         If MAX > 0 Then
-            ' DataGridView2 gets one row per VAT rate, FIVA1 to FIVA4, matching cao values 0 to 3.
-            ' DataGridView3 gets a single row for the overall discount and total.
             DataGridView1.Rows.Add(MAX)
-            DataGridView2.Rows.Add(4)
-            DataGridView3.Rows.Add(1)
             Dim sqlread As String = "SELECT * FROM ContenutoFattura WHERE Fattura=" & IDdepositomag & ""
             Dim objCommand1 As New OleDbCommand(sqlread, objConnection)
             Dim reader As OleDbDataReader = objCommand1.ExecuteReader

@@ -339,10 +339,8 @@ FINE:
         dbreader.Read()
         quantecelle = dbreader(0)
         ' Rows.Add throws for a count below 1, so an invoice with no lines ends in the error
-        ' handler. DataGridView2 gets one row per VAT rate and DataGridView3 a single totals row.
+        ' handler.
         DataGridView1.Rows.Add(quantecelle)
-        DataGridView2.Rows.Add(4)
-        DataGridView3.Rows.Add(1)
         dbreader.Close()
 
         comm = New System.Data.OleDb.OleDbCommand("SELECT * FROM ContenutoFatturaR WHERE Fattura=" & IDfattura & "", objConnection)

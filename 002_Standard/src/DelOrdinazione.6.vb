@@ -282,11 +282,8 @@ myerror:
         Dim myreader2 As OleDb.OleDbDataReader = mycommand2.ExecuteReader()
         myreader2.Read()
         Dim NumRecord As Integer = myreader2(0)
-        ' Rows are addressed from index 0, so the three grids are expected to be empty here.
-        ' DataGridView2 gets one row per VAT rate and DataGridView3 gets one totals row.
+        ' Rows are addressed from index 0, so the grid is expected to be empty here.
         DataGridView1.Rows.Add(NumRecord)
-        DataGridView2.Rows.Add(4)
-        DataGridView3.Rows.Add(1)
         myreader2.Close()
 
         ' SELECT * is read by position, so the indexes below depend on the column order of

@@ -62,10 +62,6 @@ Partial Public Class DelPreventivo
         ' One grid row per stored line. The loop below reads exactly this many records, so both
         ' queries must use the same filter.
         DataGridView1.Rows.Add(numrighe)
-        ' One summary row per VAT rate, indexed by fiva from 0 to 3. DataGridView3 holds the
-        ' single grand-total row.
-        DataGridView2.Rows.Add(4)
-        DataGridView3.Rows.Add(1)
         myReader.Close()
 
         strSelect = "SELECT * FROM ContenutoPreventivo WHERE Fattura=" & idfatt & ""

@@ -53,10 +53,6 @@ Partial Public Class ModDDT
         ' With no lines, none of the three grids gets rows.
         If da > 0 Then
             DataGridView1.Rows.Add(da)
-            ' There is one summary row per VAT rate, in the order set by I_combo_registrocassa: 0
-            ' exempt, 1 for 4, 2 for 10, 3 for 20.
-            DataGridView2.Rows.Add(4)
-            DataGridView3.Rows.Add(1)
 
             sql = "SELECT * FROM ContenutoDDT WHERE Fattura=" & recordId & ""
 

@@ -67,11 +67,8 @@ Partial Public Class ModFattura
         objDataReader.Close()
 
         If numerorighe > 0 Then
-            ' Adds as many blank rows as there are stored lines. DataGridView2 gets one row per
-            ' rate bucket (Aliquotaa 0 to 3), and DataGridView3 gets one totals row.
+            ' Adds as many blank rows as there are stored lines.
             DataGridView1.Rows.Add(numerorighe)
-            DataGridView2.Rows.Add(4)
-            DataGridView3.Rows.Add(1)
 
             strSQL = "SELECT * FROM ContenutoFattura WHERE Fattura=" & IDF & ""
             comando = New OleDbCommand(strSQL, objConnection)

@@ -377,8 +377,6 @@ Errore:
         If Numerorighe > 0 Then
 
             DataGridView1.Rows.Add(Numerorighe)
-            DataGridView2.Rows.Add(4)
-            DataGridView3.Rows.Add(1)
 
             'Salvataggio Righe
             Tabella = "SELECT * FROM ContenutoFatturaR" _

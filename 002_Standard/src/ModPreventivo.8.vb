@@ -49,10 +49,6 @@ Partial Public Class ModPreventivo
         If numrighe > 0 Then
             ' Rows are addressed from index 0, so the grid must be empty before this is called.
             DataGridView1.Rows.Add(numrighe)
-            ' There is one row per VAT field, FIVA1 to FIVA4, in that order. sistemadecimaliLOAD
-            ' formats exactly rows 0 to 3.
-            DataGridView2.Rows.Add(4)
-            DataGridView3.Rows.Add(1)
 
 
             'riempimento righe

@@ -311,11 +311,6 @@ errore:
         If totalerighe > 0 Then
             DataGridView1.Rows.Add(totalerighe)
 
-            ' Adds one row per VAT bucket, indexed 0 to 3 by codiciva below, plus one summary
-            ' row. None of them are added when the receipt has no lines.
-            DataGridView2.Rows.Add(4) '4 scaglioni
-            DataGridView3.Rows.Add(1) 'riga riepilogo iva
-
             '-------------------------------INIZIALIZZA RIGHE------------
             stringasql = "SELECT * FROM ContenutoRicevutaFiscale WHERE Fattura=" & id_rf & ""
             Dim cmd2 As New OleDbCommand(stringasql, objConnection)

@@ -206,11 +206,7 @@ ERR_caricamento_Fatt:
         rowcount = dr9(0)
         dr9.Close()
         If rowcount > 0 Then
-            ' Adds four summary rows, one per VAT rate, and one footer row; the rate row index
-            ' comes from the match further down.
             DataGridView1.Rows.Add(rowcount)
-            DataGridView2.Rows.Add(4)
-            DataGridView3.Rows.Add(1)
             query = "SELECT * FROM ContenutoOrdinazione WHERE Fattura=" & ORDINE & ""
             Dim dc81 = New OleDbCommand(query, objConnection)
             Dim drcx As OleDbDataReader = dc81.ExecuteReader()

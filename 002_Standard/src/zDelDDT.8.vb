@@ -37,10 +37,6 @@ Partial Public Class zDelDDT
             ' The loop fills rows from index 0, so the grids must be empty before this call.
             ' Otherwise the new rows are appended but the old ones are overwritten.
             DataGridView1.Rows.Add(numerorighe)
-            ' There are four rows, one per VAT bucket, indexed by iva below: 0 Esente, 1 is 4%, 2
-            ' is 10% and 3 is 20%.
-            DataGridView2.Rows.Add(4)
-            DataGridView3.Rows.Add(1)
             SQLString = "SELECT * FROM ContenutoDDT WHERE Fattura=" & IDfattura & ""
 
             Dim cmdr1003 As New MySql.Data.MySqlClient.MySqlCommand(SQLString, objConnection)

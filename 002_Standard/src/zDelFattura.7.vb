@@ -56,13 +56,9 @@ Partial Public Class zDelFattura
 
         If NumeroRighe > 0 Then
 
-            ' Rows are appended but written from index 0, so all three grids must be empty
+            ' Rows are appended but written from index 0, so the grid must be empty
             ' beforehand or the new values overwrite older rows.
             DataGridView1.Rows.Add(NumeroRighe)
-            ' Four rows, one for each VAT rate chosen in the Select Case below.
-            DataGridView2.Rows.Add(4)
-            ' A single row holding the invoice-wide fixed discount and net total.
-            DataGridView3.Rows.Add(1)
 
             Dim sqlleggiRighe As String = "SELECT * FROM ContenutoFattura WHERE Fattura=" & IDFattura & ""
             Dim objleggireRighe As New MySqlCommand(sqlleggiRighe, objConnection)

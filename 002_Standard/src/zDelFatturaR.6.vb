@@ -333,9 +333,6 @@ ERR1:
         ' Rows.Add appends, and the loop writes from index 0 onward, so the grids must start
         ' empty. A count of 0 makes Rows.Add throw and control goes to ERR1.
         DataGridView1.Rows.Add(righe)
-        ' Four VAT rows, indexed by NumeroIVA 0 to 3, and one totals row in DataGridView3.
-        DataGridView2.Rows.Add(4)
-        DataGridView3.Rows.Add(1)
         objReader2.Close()
 
         ' SELECT * is read by column position, so the column order of ContenutoFatturaR must stay

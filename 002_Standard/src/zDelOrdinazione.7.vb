@@ -37,11 +37,8 @@ Partial Public Class zDelOrdinazione
         r = mysqlc.ExecuteReader
         r.Read()
         righedafare = r(0)
-        ' The grid gets one row per counted line. DataGridView2 gets one row per VAT rate, in the
-        ' order FIVA1 to FIVA4, and DataGridView3 gets a single totals row.
+        ' The grid gets one row per counted line.
         DataGridView1.Rows.Add(righedafare)
-        DataGridView2.Rows.Add(4)
-        DataGridView3.Rows.Add(1)
         r.Close()
 
         Dim ds As MySqlDataReader

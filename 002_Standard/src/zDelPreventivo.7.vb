@@ -56,9 +56,6 @@ Partial Public Class zDelPreventivo
         ' empty before this runs, or old rows and totals get mixed in. Add with a count below 1
         ' raises, so a quote with no items ends in Err_.
         DataGridView1.Rows.Add(conta)
-        ' One row for each tax rate FIVA1 to FIVA4, then a single overall summary row.
-        DataGridView2.Rows.Add(4)
-        DataGridView3.Rows.Add(1)
 
         Reader1.Close()
 

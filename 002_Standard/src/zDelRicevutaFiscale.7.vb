@@ -53,11 +53,8 @@ Partial Public Class zDelRicevutaFiscale
         scarico.Read()
         Dim numrighe As Integer
         numrighe = scarico.Item(0)
-        ' Rows are appended, never cleared here. The per-rate grid needs exactly the 4 rows that
-        ' fiva indexes (0 to 3), and the summary grid needs one row.
+        ' Rows are appended, never cleared here.
         DataGridView1.Rows.Add(numrighe)
-        DataGridView2.Rows.Add(4)
-        DataGridView3.Rows.Add(1)
         scarico.Close()
 
         sql = "SELECT * FROM ContenutoRicevutaFiscale WHERE Fattura=" & numerol & ""

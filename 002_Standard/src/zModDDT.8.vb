@@ -56,10 +56,6 @@ Partial Public Class zModDDT
             ' The grid is sized from the count before reading, and the loop reads exactly that
             ' many rows without checking Read.
             DataGridView1.Rows.Add(numero)
-            ' One summary row per VAT bucket: 0 for Esente, 1 for 4, 2 for 10, 3 for 20, matching
-            ' riga below.
-            DataGridView2.Rows.Add(4)
-            DataGridView3.Rows.Add(1)
             sql = "SELECT * FROM ContenutoDDT WHERE Fattura=" & ID & ""
             objCommand = New MySqlCommand(sql, objConnection)
             drMyData = objCommand.ExecuteReader

@@ -36,11 +36,6 @@ Partial Public Class zModFattura
             ' Rows are appended and then addressed from index 0, so the grid must be empty when
             ' this runs.
             DataGridView1.Rows.Add(numerorighe)
-            ' One row per VAT rate, in the order FIVA1 to FIVA4, matching indexes 0 to 3 in the
-            ' Select Case below.
-            DataGridView2.Rows.Add(4)
-            ' A single row holding the invoice-wide discount total and the VAT-inclusive total.
-            DataGridView3.Rows.Add(1)
             Dim contenutofatt As String = "SELECT * FROM ContenutoFattura WHERE Fattura=" & idfattura & ""
             Dim selezionecontenutoFatt As New MySqlCommand(contenutofatt, objConnection)
             Dim readercontenutofatt As MySqlDataReader = selezionecontenutoFatt.ExecuteReader

@@ -427,11 +427,7 @@ errHandler:
 
         If NumRighe > 0 Then
 
-            ' DataGridView2 gets one row per VAT rate (four in all) and DataGridView3 gets one
-            ' totals row. Both are filled only when the invoice has line items.
             DataGridView1.Rows.Add(NumRighe)
-            DataGridView2.Rows.Add(4)
-            DataGridView3.Rows.Add(1)
 
             ' SELECT * is read by column position, so a change to the ContenutoFatturaR column
             ' order moves every cell below.

@@ -35,10 +35,6 @@ Partial Public Class zModRicevutaFiscale
         ' The count sizes the grid before the read, and the loop then reads exactly Righe rows.
         If Righe > 0 Then
             DataGridView1.Rows.Add(Righe)
-            ' Four rows, one per VAT rate: FIVA1 is row 0 and FIVA4 is row 3.
-            DataGridView2.Rows.Add(4)
-            ' One row holding the overall discount and net totals.
-            DataGridView3.Rows.Add(1)
             stringasql = "SELECT * FROM ContenutoRicevutaFiscale WHERE Fattura=@Fattura"
             Dim Command1_1 As New MySqlCommand(stringasql, objConnection)
             Command1_1.Parameters.AddWithValue("@Fattura", ID)

@@ -258,11 +258,7 @@ Err_Line:   ' Error-handling routines.
         objReaderrighefattura1.Close()
         If qcount6 > 0 Then
             ' Rows(i) below starts at index 0, so DataGridView1 must be empty beforehand.
-            ' DataGridView2 gets four rows, one for each of FIVA1..FIVA4. DataGridView3 gets one
-            ' row for the totals.
             DataGridView1.Rows.Add(qcount6)
-            DataGridView2.Rows.Add(4)
-            DataGridView3.Rows.Add(1)
 
             Dim objcmdLinea2 As MySqlCommand
             Dim objReaderrighefattura2 As MySqlDataReader
