@@ -30,6 +30,7 @@ Partial Public Class Principale
                     ' below.
                     If (MsgBox("L'esportazione dei dati dal server remoto potrebbe richiedere molto tempo. Proseguire?", MsgBoxStyle.YesNo)) = MsgBoxResult.Yes Then
                         Dim COMANDO As String = ""
+                        Directory.CreateDirectory(Application.StartupPath & "\AutoBackup")
 
                         'BACKUP - SQL
                         Select Case TextAutoSaveDB.Text
@@ -183,7 +184,7 @@ Partial Public Class Principale
 
                     If (MsgBox("L'esportazione dei dati dal server remoto potrebbe richiedere molto tempo. Proseguire?", MsgBoxStyle.YesNo)) = MsgBoxResult.Yes Then
                         'BACKUP - SQL
-
+                        Directory.CreateDirectory(Application.StartupPath & "\AutoBackup")
                         COMANDO = """" & Application.StartupPath & "\mysqldump.exe"" --user=" & QuotaArgomento(TextBoxiUser.Text) & " --password=" & QuotaArgomento(TextBoxiPassword.Text) & " --host=" & QuotaArgomento(TextBoxiIndirizzo.Text) & " " & QuotaArgomento(TextBoxiDatabase.Text) & " -r " & """" & Application.StartupPath & "\AutoBackup\" & NomeFile2 & """"
                         Shell(COMANDO, AppWinStyle.Hide, True, -1)
 
