@@ -58,7 +58,7 @@ Public Class Backup
             Dim timer As New Timer With {.Interval = 100}
             AddHandler timer.Tick, Sub()
                                        For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
-                                           If f.Visible AndAlso f.GetType().Name.EndsWith("DialogForm") Then f.DialogResult = DialogResult.OK
+                                           If f.Visible AndAlso f.GetType().Name = "DialogForm" Then RispondiDialogo(f)
                                        Next
                                    End Sub
             timer.Start()

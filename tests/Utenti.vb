@@ -600,7 +600,7 @@ Public Class Utenti
     End Sub
 
     ' The same on MariaDB: Importa first takes a .sql copy of the remote database (here made with
-    ' the server's own dump tool, as Esporta makes it with mysqldump.exe, which this machine lacks),
+    ' the server's own dump tool, as Esporta makes it with mysqldump.exe),
     ' drops the remote tables, makes them again and fills them from the copy; the .mdb step is
     ' cancelled (no file picked) and the pictures left.
     <Test>
