@@ -1,8 +1,8 @@
 ' Stand-in for System.Windows.Forms.PrintPreviewDialog, compiled into the program (it wins over the
 ' framework's class of the same name): under Mono the dialog shows the preview, but its print button
 ' only writes a line on the console, and the preview leaves its own print controller on the document.
-' This one shows the same preview control, and its print button prints the document on its printer,
-' as the dialog does on Windows.
+' This one shows the same preview control, and its print button prints the document on its printer
+' through the StandardPrintController stand-in, as the dialog does on Windows.
 Imports System.Drawing.Printing
 
 Namespace Global.System.Windows.Forms
@@ -12,7 +12,6 @@ Namespace Global.System.Windows.Forms
 
         Private ReadOnly Anteprima As New PrintPreviewControl With {.Dock = DockStyle.Fill}
         Private ReadOnly Barra As New ToolStrip
-        Private Controllore As PrintController
         Private WithEvents Stampa As New ToolStripButton("Stampa") With {.Name = "Stampa"}
         Private WithEvents Chiudi As New ToolStripButton("Chiudi") With {.Name = "Chiudi"}
 
@@ -29,14 +28,13 @@ Namespace Global.System.Windows.Forms
                 Return Anteprima.Document
             End Get
             Set(ByVal value As PrintDocument)
-                If value IsNot Nothing Then Controllore = value.PrintController
                 Anteprima.Document = value
             End Set
         End Property
 
         Private Sub Stampa_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Stampa.Click
             If Document Is Nothing Then Return
-            Document.PrintController = Controllore
+            Document.PrintController = New StandardPrintController()
             Document.Print()
         End Sub
 
