@@ -492,17 +492,6 @@ Public Class Documenti
         Leggi(remota, sql)
     End Sub
 
-    ' The item at indice of the form's list picked, as the user picks it: Windows raises
-    ' SelectedIndexChanged also when the item picked is the one already selected.
-    Private Shared Sub Scegli(ByVal form As Form, ByVal lista As String, ByVal indice As Integer)
-        Dim combo As ComboBox = Casella(form, lista)
-        If combo.SelectedIndex <> indice Then
-            combo.SelectedIndex = indice
-        Else
-            GetType(ComboBox).GetMethod("OnSelectedIndexChanged", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(combo, {EventArgs.Empty})
-        End If
-    End Sub
-
     ' The list form (DataGridView4) shows the one document, number 1 of this year made out to
     ' destinatario (its last column, Cliente); a click on it loads it: its surname and its two rows.
     Private Shared Sub Elenco(ByVal lista As Form, ByVal destinatario As String)
@@ -518,28 +507,6 @@ Public Class Documenti
     Private Shared Sub Clicca(ByVal griglia As DataGridView, ByVal riga As Integer)
         griglia.CurrentCell = griglia.Rows(riga).Cells(0)
         GetType(Control).GetMethod("OnMouseClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(griglia, {New MouseEventArgs(MouseButtons.Left, 1, 10, 10, 0)})
-    End Sub
-
-    ' A button of the form pressed.
-    Private Shared Sub Clic(ByVal form As Form, ByVal pulsante As String)
-        Dim b As Button = Casella(form, pulsante)
-        Assert.IsTrue(b.Enabled AndAlso b.Visible, pulsante)
-        b.PerformClick()
-    End Sub
-
-    ' One row typed into the document's row boxes (quantity, description, unit price, and the VAT
-    ' and no discount where the form shows them) with the first unit of measure, then "Inserisci
-    ' riga".
-    Private Shared Sub Riga(ByVal form As Form, ByVal quantita As String, ByVal descrizione As String, ByVal prezzo As String, ByVal iva As String)
-        Scegli(form, "ComboBox2", 0)
-        Casella(form, "TextBox10").Text = quantita
-        Casella(form, "TextBox11").Text = descrizione
-        Casella(form, "TextBox12").Text = prezzo
-        Dim aliquote As ComboBox = Casella(form, "ComboBox3")
-        If aliquote.Visible Then aliquote.SelectedIndex = aliquote.Items.Cast(Of Object).Select(Function(v) v.ToString()).ToList().IndexOf(iva)
-        Dim sconto As TextBox = Casella(form, "TextBox14")
-        If sconto.Visible Then sconto.Text = "0,00"
-        Clic(form, "Button5")
     End Sub
 
     ' The cups-pdf printer set up to write its PDFs in a fresh folder, which is returned, once the

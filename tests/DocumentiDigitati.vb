@@ -155,36 +155,11 @@ Public Class DocumentiDigitati
         Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
     End Sub
 
-    ' The item at indice of the form's list picked, as the user picks it.
-    Private Shared Sub Scegli(ByVal form As Form, ByVal lista As String, ByVal indice As Integer)
-        Dim combo As ComboBox = Casella(form, lista)
-        If combo.SelectedIndex <> indice Then
-            combo.SelectedIndex = indice
-        Else
-            GetType(ComboBox).GetMethod("OnSelectedIndexChanged", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(combo, {EventArgs.Empty})
-        End If
-    End Sub
-
-    ' A button of the form pressed.
-    Private Shared Sub Clic(ByVal form As Form, ByVal pulsante As String)
-        Dim b As Button = Casella(form, pulsante)
-        Assert.IsTrue(b.Enabled AndAlso b.Visible, pulsante)
-        b.PerformClick()
-    End Sub
-
     ' The first payment picked, then one row typed (1 descrizione at 10,00 and 22% where the form
     ' shows the VAT, no discount) with the first unit, then "Inserisci riga".
     Private Shared Sub Riga(ByVal form As Form, ByVal descrizione As String)
         Scegli(form, "ComboBox4", 0)
-        Scegli(form, "ComboBox2", 0)
-        Casella(form, "TextBox10").Text = "1"
-        Casella(form, "TextBox11").Text = descrizione
-        Casella(form, "TextBox12").Text = "10,00"
-        Dim aliquote As ComboBox = Casella(form, "ComboBox3")
-        If aliquote.Visible Then aliquote.SelectedIndex = aliquote.Items.Cast(Of Object).Select(Function(v) v.ToString()).ToList().IndexOf("22")
-        Dim sconto As TextBox = Casella(form, "TextBox14")
-        If sconto.Visible Then sconto.Text = "0,00"
-        Clic(form, "Button5")
+        Programma.Riga(form, "1", descrizione, "10,00", "22")
     End Sub
 
 End Class

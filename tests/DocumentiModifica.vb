@@ -100,36 +100,4 @@ Public Class DocumentiModifica
                  String.Concat({"DatiDDT", "DatiPreventivi", "DatiOrdinazione"}.Select(Function(t) "INSERT INTO " & t & " (ID,Nome,Via,N,CAP,Citta,Stato,Piva,CF,Reg,Logo) VALUES (0,'Ottica Prova','Via Roma','1','00100','Roma','Italia','01234567890','','','');")))
     End Sub
 
-    ' The item at indice of the list picked; SelectedIndexChanged is raised also when it is the one
-    ' already selected, as Windows raises it.
-    Private Shared Sub Scegli(ByVal form As Form, ByVal lista As String, ByVal indice As Integer)
-        Dim combo As ComboBox = Casella(form, lista)
-        If combo.SelectedIndex <> indice Then
-            combo.SelectedIndex = indice
-        Else
-            GetType(ComboBox).GetMethod("OnSelectedIndexChanged", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(combo, {EventArgs.Empty})
-        End If
-    End Sub
-
-    ' One row typed with the first unit, its VAT and no discount where the form shows them, then
-    ' "Inserisci riga".
-    Private Shared Sub Riga(ByVal form As Form, ByVal quantita As String, ByVal descrizione As String, ByVal prezzo As String, ByVal iva As String)
-        Scegli(form, "ComboBox2", 0)
-        Casella(form, "TextBox10").Text = quantita
-        Casella(form, "TextBox11").Text = descrizione
-        Casella(form, "TextBox12").Text = prezzo
-        Dim aliquote As ComboBox = Casella(form, "ComboBox3")
-        If aliquote.Visible Then aliquote.SelectedIndex = aliquote.Items.Cast(Of Object).Select(Function(v) v.ToString()).ToList().IndexOf(iva)
-        Dim sconto As TextBox = Casella(form, "TextBox14")
-        If sconto.Visible Then sconto.Text = "0,00"
-        Clic(form, "Button5")
-    End Sub
-
-    ' A button of the form pressed.
-    Private Shared Sub Clic(ByVal form As Form, ByVal pulsante As String)
-        Dim b As Button = Casella(form, pulsante)
-        Assert.IsTrue(b.Enabled AndAlso b.Visible, pulsante)
-        b.PerformClick()
-    End Sub
-
 End Class

@@ -341,6 +341,39 @@ Friend Module Programma
         f.DialogResult = DialogResult.OK
     End Sub
 
+    ' The item at indice of the form's list picked, as the user picks it: Windows raises
+    ' SelectedIndexChanged also when the item picked is the one already selected.
+    Sub Scegli(ByVal form As Form, ByVal lista As String, ByVal indice As Integer)
+        Dim combo As ComboBox = Casella(form, lista)
+        If combo.SelectedIndex <> indice Then
+            combo.SelectedIndex = indice
+        Else
+            GetType(ComboBox).GetMethod("OnSelectedIndexChanged", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(combo, {EventArgs.Empty})
+        End If
+    End Sub
+
+    ' A button of the form pressed.
+    Sub Clic(ByVal form As Form, ByVal pulsante As String)
+        Dim b As Button = Casella(form, pulsante)
+        Assert.IsTrue(b.Enabled AndAlso b.Visible, pulsante)
+        b.PerformClick()
+    End Sub
+
+    ' One row typed into the document's row boxes (quantity, description, unit price, and the VAT
+    ' and no discount where the form shows them) with the first unit of measure, then "Inserisci
+    ' riga".
+    Sub Riga(ByVal form As Form, ByVal quantita As String, ByVal descrizione As String, ByVal prezzo As String, ByVal iva As String)
+        Scegli(form, "ComboBox2", 0)
+        Casella(form, "TextBox10").Text = quantita
+        Casella(form, "TextBox11").Text = descrizione
+        Casella(form, "TextBox12").Text = prezzo
+        Dim aliquote As ComboBox = Casella(form, "ComboBox3")
+        If aliquote.Visible Then aliquote.SelectedIndex = aliquote.Items.Cast(Of Object).Select(Function(v) v.ToString()).ToList().IndexOf(iva)
+        Dim sconto As TextBox = Casella(form, "TextBox14")
+        If sconto.Visible Then sconto.Text = "0,00"
+        Clic(form, "Button5")
+    End Sub
+
     ' A script of the stand-ins (stubs/cartella/script), run to its end; it must succeed.
     Sub EseguiStub(ByVal cartella As String, ByVal script As String, Optional ByVal argomenti As String = "")
         Using p As Process = Process.Start(New ProcessStartInfo(Radice("stubs", cartella, script), argomenti) With {.UseShellExecute = False})
