@@ -274,7 +274,7 @@ Partial Public Class Principale
             Dim TestoSql As String
 
             Try
-                TestoSql = "SELECT * FROM IvaOpzioni WHERE ID=0"
+                TestoSql = "SELECT * FROM OpzioniIva WHERE ID=0"
                 objCommand = New OleDbCommand(TestoSql, objConnection2)
                 objdata = objCommand.ExecuteReader
                 objdata.Read()
@@ -457,7 +457,7 @@ Partial Public Class Principale
             objdata02.Close()
             TextAutoSaveDB.Text = AutoSaveDB
 
-            TestoSql10 = "SELECT * FROM IvaOpzioni WHERE ID=0"
+            TestoSql10 = "SELECT * FROM OpzioniIva WHERE ID=0"
             objCommand010 = New MySqlCommand(TestoSql10, objConnection0)
             objdata010 = objCommand010.ExecuteReader
             objdata010.Read()
