@@ -149,6 +149,12 @@ Public Class DatiMail
         If objConnection.State = ConnectionState.Open Then
             objConnection.Close()
         End If
+        If Principale.TextBoxiAnagrafica.Text <> "0" Or Principale.TextBoxiPreventivi.Text <> "0" Then 'le mail z leggono mittente e smtp sul server
+            EseguiComando(ConnessioneMySql(), "DELETE FROM SMTP WHERE ID=0")
+            EseguiComando(ConnessioneMySql(), "INSERT INTO SMTP (SMTP,ID) VALUES (@p0,0)", TextBox3.Text)
+            EseguiComando(ConnessioneMySql(), "DELETE FROM DatiMail WHERE ID=0")
+            EseguiComando(ConnessioneMySql(), "INSERT INTO DatiMail (Mail,Mittente,ID) VALUES (@p0,@p1,0)", TextBox1.Text, TextBox2.Text)
+        End If
 
         If objConnection.State = ConnectionState.Closed Then
             objConnection.Open()
