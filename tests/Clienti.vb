@@ -30,7 +30,7 @@ Public Class Clienti
             Premi(registro, "Button1")
             Dim nuovo As Form = Modulo(z & "InsCliente")
             Attendi(Function() nuovo.Visible)
-            Scrivi(nuovo, "TextBox2", "Rossi", "TextBox3", "Maria", "TextBox17", "Firenze", "TextBox23", "055123456", "TextBox8", "Prato")
+            Scrivi(nuovo, "TextBox2", "Rossi", "TextBox3", "Maria", "TextBox17", "Firenze", "TextBox13", "055123456", "TextBox8", "Prato")
             Premi(nuovo, "Button1")
             Dim scheda As Form = Modulo(z & "SchedaCliente")
             Attendi(Function() scheda.Visible)

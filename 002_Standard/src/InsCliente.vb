@@ -19,7 +19,7 @@ Public Class InsCliente
     ' the notes (26 to 29) are TextBox26 in pieces of 250 characters, the date of entry (30) is today's.
     Protected Function Caselle() As TextBox()
         Return {Nothing, TextBox1, TextBox2, TextBox3, TextBox4, Nothing, TextBox6, TextBox8, TextBox9, TextBox10, TextBox11, TextBox12,
-            TextBox17, TextBox18, TextBox19, TextBox20, TextBox21, TextBox7, TextBox16, TextBox27, TextBox13, TextBox23, TextBox14, TextBox24, TextBox15, TextBox25,
+            TextBox17, TextBox18, TextBox19, TextBox20, TextBox21, TextBox7, TextBox16, TextBox27, TextBox23, TextBox13, TextBox14, TextBox24, TextBox15, TextBox25,
             Nothing, Nothing, Nothing, Nothing, Nothing, TextBox5, TextBox22}
     End Function
 
