@@ -44,6 +44,7 @@ Public Class zPrimaNota
         ' The list must be filled before carica and before any insert, which reads ComboBox1.Text
         ' as the type.
         riempicombo()
+        canc()
         carica()
     End Sub
 
@@ -68,7 +69,7 @@ Public Class zPrimaNota
 
 
     Private Sub canc()
-        TextBox2.Text = ""
+        TextBox2.Text = Date.Today.Day & "/" & Date.Today.Month & "/" & Date.Today.Year
         TextBox3.Text = ""
         ComboBox1.SelectedIndex = 0
         TextBox5.Text = "0,00"
