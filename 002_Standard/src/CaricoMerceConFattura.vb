@@ -43,12 +43,13 @@ Errore:
         On Error GoTo Errore
         Dim cn As DbConnection = Connessione()
         Dim fornitore As String = ComboBox1.Text.Substring(ComboBox1.Text.IndexOf(" - ") + 3)
+        Dim fornitoreID As Object = LeggiValore(cn, "SELECT Fornitori.ID FROM Fornitori,ClienteFatturaR WHERE ClienteFatturaR.Fattura=@p0 AND Fornitori.RagioneSociale=ClienteFatturaR.RagSociale AND Fornitori.Cognome=ClienteFatturaR.Cognome AND Fornitori.Nome=ClienteFatturaR.Nome", Fatture(ComboBox1.SelectedIndex))
         For Each riga As DataGridViewRow In DataGridView1.Rows
             Dim codice As String = riga.Cells(0).Value.ToString
             If codice = "" Then Continue For
             Dim IDMerce As Object = LeggiValore(cn, "SELECT ID FROM Merce WHERE CODBAR=@p0 OR CODINT=@p1", codice, codice)
             If IDMerce Is Nothing Then
-                EseguiComando(cn, "INSERT INTO Merce (CODBAR,CODINT,Campo1,Campo2,FornitoreNome,FornitoreID) VALUES (@p0,'',@p1,@p2,@p3,0)", codice, riga.Cells(1).Value, riga.Cells(3).Value, fornitore)
+                EseguiComando(cn, "INSERT INTO Merce (CODBAR,CODINT,Campo1,Campo2,FornitoreNome,FornitoreID) VALUES (@p0,'',@p1,@p2,@p3,@p4)", codice, riga.Cells(1).Value, riga.Cells(3).Value, fornitore, If(fornitoreID, -1))
                 IDMerce = LeggiValore(cn, "SELECT max(ID) FROM Merce")
                 EseguiComando(cn, "INSERT INTO Materiale (Nome,CodInterno,PrezzoV,PrezzoA,CodEsterno,IVAConsigliata,Merce) VALUES (@p0,'',0,@p1,'',@p2,@p3)", riga.Cells(1).Value, riga.Cells(3).Value, riga.Tag.ToString, IDMerce)
             End If

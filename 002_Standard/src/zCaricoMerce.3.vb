@@ -23,7 +23,7 @@ Partial Public Class zCaricoMerce
     ''' </summary>
     Private Sub merce()
         On Error GoTo Err_gestione
-        ScriviMerce(objConnection, Me, If(ComboBox2.SelectedIndex < 0, 0, FornitoriID(ComboBox2.SelectedIndex)))
+        ScriviMerce(objConnection, Me, If(ComboBox2.SelectedIndex < 0, -1, FornitoriID(ComboBox2.SelectedIndex)))
         AccodaEtichetta(objConnection, Me)
 Err_gestione:
         If Err.Number <> 0 Then SegnalaErrore(Me.Name)
