@@ -339,7 +339,7 @@ gestioneerrore:
             myDR5.Close()
         End If
 
-        sql = "SELECT count(*) FROM Movimenti WHERE Tipologia='SPOSTAMENTO' and Magazzino2=" & MAGAZZINO(ComboBox1.SelectedIndex)
+        sql = "SELECT count(*) FROM Movimenti WHERE Tipologia='SPOSTAMENTO' and Magazzino1=" & MAGAZZINO(ComboBox1.SelectedIndex) & " and Magazzino2<>" & MAGAZZINO(ComboBox1.SelectedIndex)
 
         Dim myCommand00 As New MySqlCommand(sql, objConnection)
         Dim myDR44 As MySqlDataReader
