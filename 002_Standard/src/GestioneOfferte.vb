@@ -299,12 +299,11 @@ Public Class GestioneOfferte
     Private Sub SalvaNuovaOfferta()
 
         Try
-            ' The extracted name keeps its leading backslash: for "C:\foto\a.jpg", LastIndexOf
-            ' gives 7 and Substring(7, 6) gives "\a.jpg". An empty path (index -1) fails here.
+            ' The picture's file name is kept under Img\Volantini. An empty path fails here.
             ' File.Copy does not overwrite, so it fails if the file already exists, including when
             ' the path already points into Volantini. Every failure is swallowed and the original
             ' path is stored unchanged.
-            Dim _Filename = Principale.PercorsoDati & "\Img\Volantini\" & TextBox76.Text.Substring(TextBox76.Text.LastIndexOf("\"), TextBox76.TextLength - TextBox76.Text.LastIndexOf("\"))
+            Dim _Filename = System.IO.Path.Combine(Principale.PercorsoDati, "Img", "Volantini", System.IO.Path.GetFileName(TextBox76.Text))
             IO.File.Copy(TextBox76.Text, _Filename)
             TextBox76.Text = _Filename
         Catch ex As Exception
@@ -425,7 +424,7 @@ Public Class GestioneOfferte
     End Sub
     Private Sub ModificaOfferta()
         Try
-            Dim _Filename = Principale.PercorsoDati & "\Img\Volantini\" & TextBox76.Text.Substring(TextBox76.Text.LastIndexOf("\"), TextBox76.TextLength - TextBox76.Text.LastIndexOf("\"))
+            Dim _Filename = System.IO.Path.Combine(Principale.PercorsoDati, "Img", "Volantini", System.IO.Path.GetFileName(TextBox76.Text))
             IO.File.Copy(TextBox76.Text, _Filename)
             TextBox76.Text = _Filename
         Catch ex As Exception

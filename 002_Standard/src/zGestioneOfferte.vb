@@ -284,12 +284,9 @@ Public Class zGestioneOfferte
     Private Sub SalvaNuovaOfferta()
         Dim nuovaLocazione As String
         Try
-            ' The cut keeps the leading backslash. For example, "C:\foto\pane.jpg" has its last
-            ' "\" at 7, so Substring(7, 9) gives "\pane.jpg", and that is appended after
-            ' "\Img\Volantini\".
-            nuovaLocazione = Principale.PercorsoDati + "\Img\Volantini\" + TextBox76.Text.Substring(TextBox76.Text.LastIndexOf("\"), TextBox76.TextLength - TextBox76.Text.LastIndexOf("\"))
-            ' File.Copy does not overwrite. The copy also throws on a path with no "\" (Substring
-            ' gets -1) or on an empty box. In every such case the empty Catch keeps the original
+            ' The picture's file name is kept under Img\Volantini.
+            nuovaLocazione = System.IO.Path.Combine(Principale.PercorsoDati, "Img", "Volantini", System.IO.Path.GetFileName(TextBox76.Text))
+            ' File.Copy does not overwrite. The copy also throws on an empty box. In every such case the empty Catch keeps the original
             ' path in TextBox76, and that path is what gets stored.
             System.IO.File.Copy(TextBox76.Text, nuovaLocazione)
             TextBox76.Text = nuovaLocazione
@@ -426,7 +423,7 @@ Public Class zGestioneOfferte
         Try
             ' The path is derived and copied the same way as in SalvaNuovaOfferta. Re-saving an
             ' image that is already in Volantini throws, and the stored path is kept.
-            nuovaLocazione = Principale.PercorsoDati + "\Img\Volantini\" + TextBox76.Text.Substring(TextBox76.Text.LastIndexOf("\"), TextBox76.TextLength - TextBox76.Text.LastIndexOf("\"))
+            nuovaLocazione = System.IO.Path.Combine(Principale.PercorsoDati, "Img", "Volantini", System.IO.Path.GetFileName(TextBox76.Text))
 
             System.IO.File.Copy(TextBox76.Text, nuovaLocazione)
             TextBox76.Text = nuovaLocazione
