@@ -435,13 +435,9 @@ Partial Public Class zStampabusta
             Dim StMax As String = TovatoScad4(0)
             TovatoScad4.Close()
 
+            ' The station's owner is kept in the Access file, where the users' forms write it.
             MiaStringa = "SELECT Nome FROM Utente2 WHERE 1"
-            Dim Comutente5 As New MySqlCommand(MiaStringa, objConnection)
-            Dim Trovatoutente5 As MySqlDataReader
-            Trovatoutente5 = Comutente5.ExecuteReader
-            Trovatoutente5.Read()
-            Dim StVendutoDa As String = Trovatoutente5(0)
-            Trovatoutente5.Close()
+            Dim StVendutoDa As String = LeggiValore(ConnessioneAccess(), MiaStringa)
             ' The name is joined into the SQL text below, so its single quotes are doubled.
             StVendutoDa = StVendutoDa.Replace("'", "''")
 

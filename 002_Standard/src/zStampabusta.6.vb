@@ -122,14 +122,10 @@ Partial Public Class zStampabusta
                 Dim IDvendite As String = (MaxIDvendite(0))
                 MaxIDvendite.Close()
 
-                ' Only the first row Utente2 returns is used as the contact. An empty table makes
-                ' Selezione(0) throw.
+                ' The contact is the station's owner, kept in the Access file, where the users' forms
+                ' write it.
                 sqlInsert = "SELECT Nome FROM Utente2 WHERE 1"
-                Dim cmdSelezione As New MySqlCommand(sqlInsert, objConnection)
-                Dim Selezione As MySqlDataReader = cmdSelezione.ExecuteReader
-                Selezione.Read()
-                sContatto = (Selezione(0))
-                Selezione.Close()
+                sContatto = LeggiValore(ConnessioneAccess(), sqlInsert)
 
                 ' The reminder date comes from the last ticked box among CheckBox7 to CheckBox10,
                 ' because later lines overwrite earlier ones. Example: with 7 and 9 ticked,
@@ -173,11 +169,7 @@ Partial Public Class zStampabusta
             If dPreventivo > (CDbl(TextBox11.Text) * 1) Then
                 Dim sContatto As String
                 sqlInsert = "SELECT Nome FROM Utente2 WHERE 1"
-                Dim cmdSelezione As New MySqlCommand(sqlInsert, objConnection)
-                Dim Selezione As MySqlDataReader = cmdSelezione.ExecuteReader
-                Selezione.Read()
-                sContatto = (Selezione(0))
-                Selezione.Close()
+                sContatto = LeggiValore(ConnessioneAccess(), sqlInsert)
 
                 Dim DataStampa As Date
                 If CheckBox7.Checked = True Then DataStampa = DateTimePicker1.Value.Date
