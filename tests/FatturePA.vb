@@ -297,6 +297,10 @@ Public Class FatturePA
             GetType(DataGridView).GetMethod("OnCellDoubleClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(elenco, New Object() {New DataGridViewCellEventArgs(1, 0)})
             Dim righe As DataGridView = Casella(fast, "DataGridView1")
             Assert.AreEqual("Montatura Aurora|Lenti progressive|Comune di Roma", righe.Item(3, 0).Value & "|" & righe.Item(3, 1).Value & "|" & Casella(fast, "TextBox54").Text)
+            ' GENERA FILE XML from the list: the XML written again and archived under its year and month.
+            Directory.Delete(archivio, True)
+            Seleziona(fast, "DataGridView4", 0)
+            Clicca(fast, "Button6")
         Finally
             dialoghi.Stop()
             Esci(principale)

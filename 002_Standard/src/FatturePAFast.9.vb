@@ -83,36 +83,35 @@ Partial Public Class FatturePAFast
             Directory.CreateDirectory(Application.StartupPath & "\FattureElettroniche")
         End If
 
-        ' Column 5 must read like dd/MM/yyyy, so characters 6 to 9 give the year folder and
-        ' characters 3 and 4 give the month folder. A shorter value throws
-        ' ArgumentOutOfRangeException.
-        anno = DataGridView4.Item(5, DataGridView4.CurrentRow.Index).Value.ToString.Substring(6, 4)
+        ' Column 5 reads yyyy-MM-dd, so characters 0 to 3 give the year folder and characters 5
+        ' and 6 give the month folder. A shorter value throws ArgumentOutOfRangeException.
+        anno = DataGridView4.Item(5, DataGridView4.CurrentRow.Index).Value.ToString.Substring(0, 4)
         If Directory.Exists(Application.StartupPath & "\FattureElettroniche\" & anno) = True Then
         Else
             Directory.CreateDirectory(Application.StartupPath & "\FattureElettroniche\" & anno)
         End If
 
-        mese = DataGridView4.Item(5, DataGridView4.CurrentRow.Index).Value.ToString.Substring(3, 2)
+        mese = DataGridView4.Item(5, DataGridView4.CurrentRow.Index).Value.ToString.Substring(5, 2)
         If Directory.Exists(Application.StartupPath & "\FattureElettroniche\" & anno & "\" & mese) = True Then
         Else
             Directory.CreateDirectory(Application.StartupPath & "\FattureElettroniche\" & anno & "\" & mese)
         End If
 
-        NumeroDoc = DataGridView4.Item(2, DataGridView4.CurrentRow.Index).Value.ToString.Substring(DataGridView4.Item(2, DataGridView4.CurrentRow.Index).Value.ToString.Length - 9, 5)
+        NumeroDoc = DataGridView4.Item(8, DataGridView4.CurrentRow.Index).Value.ToString.Substring(DataGridView4.Item(8, DataGridView4.CurrentRow.Index).Value.ToString.Length - 9, 5)
         If NumeroDoc.Length > 4 Then
-            NumeroDoc = DataGridView4.Item(2, DataGridView4.CurrentRow.Index).Value.ToString.Substring(DataGridView4.Item(2, DataGridView4.CurrentRow.Index).Value.ToString.Length - 9, 5)
+            NumeroDoc = DataGridView4.Item(8, DataGridView4.CurrentRow.Index).Value.ToString.Substring(DataGridView4.Item(8, DataGridView4.CurrentRow.Index).Value.ToString.Length - 9, 5)
         End If
-        ' The archive file is named after column 2 and holds the text of column 7. Answering No
-        ' writes nothing and shows no message.
-        If File.Exists(Application.StartupPath & "\FattureElettroniche\" & anno & "\" & mese & "\" & DataGridView4.Item(2, DataGridView4.CurrentRow.Index).Value) = True Then
-            If MsgBox("Il file " & DataGridView4.Item(2, DataGridView4.CurrentRow.Index).Value & " è già presente, SOVRASCRIVERLO??", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
+        ' The archive file is named after column 8, the XML file's name, and holds the text of
+        ' column 7. Answering No writes nothing and shows no message.
+        If File.Exists(Application.StartupPath & "\FattureElettroniche\" & anno & "\" & mese & "\" & DataGridView4.Item(8, DataGridView4.CurrentRow.Index).Value) = True Then
+            If MsgBox("Il file " & DataGridView4.Item(8, DataGridView4.CurrentRow.Index).Value & " è già presente, SOVRASCRIVERLO??", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                 'SOVRASCRIVERLO
-                File.Delete(Application.StartupPath & "\FattureElettroniche\" & anno & "\" & mese & "\" & DataGridView4.Item(2, DataGridView4.CurrentRow.Index).Value)
-                File.AppendAllText(Application.StartupPath & "\FattureElettroniche\" & anno & "\" & mese & "\" & DataGridView4.Item(2, DataGridView4.CurrentRow.Index).Value, DataGridView4.Item(7, DataGridView4.CurrentRow.Index).Value)
+                File.Delete(Application.StartupPath & "\FattureElettroniche\" & anno & "\" & mese & "\" & DataGridView4.Item(8, DataGridView4.CurrentRow.Index).Value)
+                File.AppendAllText(Application.StartupPath & "\FattureElettroniche\" & anno & "\" & mese & "\" & DataGridView4.Item(8, DataGridView4.CurrentRow.Index).Value, DataGridView4.Item(7, DataGridView4.CurrentRow.Index).Value)
             End If
 
         Else
-            File.AppendAllText(Application.StartupPath & "\FattureElettroniche\" & anno & "\" & mese & "\" & DataGridView4.Item(2, DataGridView4.CurrentRow.Index).Value, DataGridView4.Item(7, DataGridView4.CurrentRow.Index).Value)
+            File.AppendAllText(Application.StartupPath & "\FattureElettroniche\" & anno & "\" & mese & "\" & DataGridView4.Item(8, DataGridView4.CurrentRow.Index).Value, DataGridView4.Item(7, DataGridView4.CurrentRow.Index).Value)
         End If
 
     End Sub
