@@ -408,7 +408,7 @@ Public Class SistemaTS
         Dim principale As Form = Accedi(messaggi)
         Dim dialoghi As Timer = RispondiDialoghi()
         Dim cartella As String = CartellaVuota()
-        Dim uscite As String() = {"fatture", "scontrini", "xml", "documenti"}.Select(Function(c) Directory.CreateDirectory(Path.Combine(cartella, c)).FullName).ToArray()
+        Dim uscite As String() = {"fatture", "scontrini", "xml", "documenti", "fatturedocumenti"}.Select(Function(c) Directory.CreateDirectory(Path.Combine(cartella, c)).FullName).ToArray()
         ' The sheet another program exports: a header row, two documents, one with no valid fiscal code.
         Dim foglio As String = Path.Combine(cartella, "documenti.xls")
         Dim excel As New Microsoft.Office.Interop.Excel.Application()
@@ -488,6 +488,11 @@ Public Class SistemaTS
             CType(Casella(utility, "Button57"), Button).PerformClick() ' CREA FILE XML, behind the demo check
             Assert.AreEqual("Nella Versione DEMO non è consentito Procedere alla creazione di questo file.", messaggi.Single())
             Esegui(utility, "CreaFileDocumenti", True)
+            ' The invoices' XLS, in a folder of its own.
+            cartelle.SelectedPath = uscite(4)
+            CType(Casella(utility, "Button16"), Button).PerformClick()
+            CType(Casella(utility, "RadioButton46"), RadioButton).Checked = True
+            CType(Casella(utility, "Button57"), Button).PerformClick()
 
             ' STAMPA MODULO 1, printed from its preview.
             Dim stampe As String() = StampaPdf(Sub() CType(Casella(utility, "Button55"), Button).PerformClick())
@@ -507,12 +512,24 @@ Public Class SistemaTS
         Assert.AreEqual(2, xml.Split({"<documentoSpesa>"}, StringSplitOptions.None).Length - 1)
         StringAssert.Contains("<dataEmissione>2026-03-06</dataEmissione>", xml)
         StringAssert.Contains("<cfCittadino>BNCLRA85M41F205C</cfCittadino>", xml)
+        StringAssert.Contains("<importo>45.5</importo>", xml)
         Assert.AreEqual({"NumeroScontrino" & vbTab & "DataScontrino" & vbTab & "Importo" & vbTab & "Dispositivo" & vbTab & "CodiceFiscale",
                          " 15" & vbTab & "05/03/2026" & vbTab & "136,50" & vbTab & "2" & vbTab & "RSSMRA80A01H501U",
                          " 17" & vbTab & "01/04/2026" & vbTab & "80,00" & vbTab & "2" & vbTab & "BNCLRA85M41F205C"}, File.ReadAllLines(Directory.GetFiles(uscite(3), "FileXLS_*.xls").Single()))
         xml = File.ReadAllText(Directory.GetFiles(uscite(3), "FileXML_*.xml").Single())
-        For Each parte As String In {"<dataEmissione>2026-03-10</dataEmissione>", "<dispositivo>1</dispositivo>", "<numDocumento>7</numDocumento>", "<importo>134,21</importo>", "</precompilata>"}
+        For Each parte As String In {"<dataEmissione>2026-03-10</dataEmissione>", "<dispositivo>1</dispositivo>", "<numDocumento>7</numDocumento>", "<importo>134.21</importo>", "</precompilata>"}
             StringAssert.Contains(parte, xml)
+        Next
+        Assert.AreEqual({"NumeroDocumento" & vbTab & "DataDocumento" & vbTab & "Importo" & vbTab & "Nominativo" & vbTab & "CodiceFiscale",
+                         " 7" & vbTab & "10/03/2026" & vbTab & "134,21" & vbTab & "---" & vbTab & "BNCLRA85M41F205C"}, File.ReadAllLines(Directory.GetFiles(uscite(4), "FileXLS_*.xls").Single()))
+        ' Both XML files as schema.xsd accepts them (an invalid one throws).
+        Dim regole As New System.Xml.XmlReaderSettings With {.ValidationType = System.Xml.ValidationType.Schema}
+        regole.Schemas.Add(Nothing, Path.Combine(Application.StartupPath, "schema.xsd"))
+        For Each c As String In {uscite(2), uscite(3)}
+            Using lettore As System.Xml.XmlReader = System.Xml.XmlReader.Create(Directory.GetFiles(c, "FileXML_*.xml").Single(), regole)
+                Do While lettore.Read()
+                Loop
+            End Using
         Next
     End Sub
 

@@ -58,7 +58,7 @@ Partial Public Class SistemaTSUtility
         strHtml += vbTab & "<cfCittadino>" & CodFiscC & "</cfCittadino>" & vbCrLf
         strHtml += vbTab & "<voceSpesa>" & vbCrLf
         strHtml += vbTab & vbTab & " <tipoSpesa>AD</tipoSpesa>" & vbCrLf
-        strHtml += vbTab & vbTab & " <importo>" & Importo & "</importo>" & vbCrLf
+        strHtml += vbTab & vbTab & " <importo>" & Importo.Replace(",", ".") & "</importo>" & vbCrLf
         strHtml += vbTab & "</voceSpesa>" & vbCrLf
         strHtml += "</documentoSpesa>" & vbCrLf
         Return strHtml
