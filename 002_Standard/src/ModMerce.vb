@@ -57,7 +57,7 @@ Errore:
     End Sub
 
     Protected Overridable Sub Conferma(ByVal cn As DbConnection)
-        ScriviMerce(cn, Me, If(ComboBox2.SelectedIndex < 0, 0, FornitoriID(ComboBox2.SelectedIndex)), IDMerce)
+        ScriviMerce(cn, Me, If(ComboBox2.SelectedIndex < 0, -1, FornitoriID(ComboBox2.SelectedIndex)), IDMerce)
         RegistraOperazione(cn, "Modificata Merce: " & TextBox1.Text & " " & TextBox3.Text)
         MsgBox("La merce è stata modificata.")
     End Sub
