@@ -769,11 +769,11 @@ Label1:
 
 #Region "MOVIMENTO"
     ''' <summary>
-    ''' Writes the goods shown into Merce, with their supplier as picked, and queues their label.
+    ''' Writes the goods shown into Merce, with the supplier whose name the box shows, and queues their label.
     ''' </summary>
     Private Sub merce()
         On Error GoTo Err_gestione
-        ScriviMerce(objConnection, Me, If(ComboBox2.SelectedIndex < 0, -1, FornitoriID(ComboBox2.SelectedIndex)))
+        ScriviMerce(objConnection, Me, If(ComboBox2.Items.IndexOf(ComboBox2.Text) < 0, -1, FornitoriID(ComboBox2.Items.IndexOf(ComboBox2.Text))))
         AccodaEtichetta(objConnection, Me)
 Err_gestione:
         If Err.Number <> 0 Then SegnalaErrore(Me.Name)
