@@ -2,10 +2,10 @@ Partial Class VisualFatturaR
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
-    ''' Puts the four VAT rates saved for invoice IDF into column 1 of the first four rows of
-    ''' DataGridView2, as text ending in "%". Any failure, including no saved row, falls back to
-    ''' FIVA1 to FIVA4. The shared connection is closed on exit even if it was open on entry, so
-    ''' callers must reopen it.
+    ''' Puts the four VAT rates saved for invoice IDF into FIVA1 to FIVA4 and into column 1 of the
+    ''' first four rows of DataGridView2, as text ending in "%". Any failure, including no saved
+    ''' row, falls back to FIVA1 to FIVA4. The shared connection is closed on exit even if it was
+    ''' open on entry, so callers must reopen it.
     ''' </summary>
     Private Sub RiempicomboIVA(ByVal IDF As Integer)
 
@@ -26,6 +26,10 @@ Partial Class VisualFatturaR
             DataGridView2.Rows.Item(1).Cells(1).Value = record5l.Item(1) & "%"
             DataGridView2.Rows.Item(2).Cells(1).Value = record5l.Item(2) & "%"
             DataGridView2.Rows.Item(3).Cells(1).Value = record5l.Item(3) & "%"
+            FIVA1 = record5l.Item(0)
+            FIVA2 = record5l.Item(1)
+            FIVA3 = record5l.Item(2)
+            FIVA4 = record5l.Item(3)
 
 
             record5l.Close()
@@ -317,9 +321,9 @@ Gestione:
                     Dim PF As Double = Math.Round((PE * ScTempo) / 100, 2, MidpointRounding.AwayFromZero)
 
                     Dim PG As Double
-                    ' Example with pa 10, PD 2, PC 4 and rate 25: (10 + (10 − 2)) × 25/100 × 2 − 4
-                    ' = 5.
-                    PG = Math.Round(((((pa + (pa - (PC / PD))) * ScTempo) / 100) * (PD)) - PC, 2, MidpointRounding.AwayFromZero)
+                    ' Example with pa 10, PD 2, PC 4 and rate 25: (10 + (10 − 2) × 25/100) × 2 − 4
+                    ' = 20.
+                    PG = Math.Round(((pa + (((pa - (PC / PD)) * ScTempo) / 100)) * (PD)) - PC, 2, MidpointRounding.AwayFromZero)
 
                     DataGridView1.Rows(NR).Cells(8).Value = PG
 

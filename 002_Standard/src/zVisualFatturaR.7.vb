@@ -4,7 +4,7 @@ Partial Public Class zVisualFatturaR
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
-    ''' Default VAT percentages. They are shown when an invoice has no stored rates and are used to
+    ''' The invoice's VAT percentages, read by RiempicomboIVA from its stored rates. They are used to
     ''' map each line to rows 0..3 of DataGridView2.
     ''' </summary>
     Dim FIVA1 As Integer
@@ -132,6 +132,10 @@ errore:
             DataGridView2.Rows(1).Cells(1).Value = MySqlRead.Item(1) & "%"
             DataGridView2.Rows(2).Cells(1).Value = MySqlRead.Item(2) & "%"
             DataGridView2.Rows(3).Cells(1).Value = MySqlRead.Item(3) & "%"
+            FIVA1 = MySqlRead.Item(0)
+            FIVA2 = MySqlRead.Item(1)
+            FIVA3 = MySqlRead.Item(2)
+            FIVA4 = MySqlRead.Item(3)
             MySqlRead.Close()
 
         Catch ex As Exception
