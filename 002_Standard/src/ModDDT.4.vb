@@ -399,7 +399,7 @@ Errore:
         inserisciriga()
         aggiornatotali()
     End Sub
-    Private Sub aggiornatotali()
+    Private Sub aggiornatotali(Optional ByVal posizione As Integer = -1, Optional ByVal segno As Integer = 1)
 
         On Error GoTo errore
         Dim riga As Integer
@@ -422,13 +422,15 @@ Errore:
         End Select
 
 
-        ' Adds the newest line's columns 5, 7 and 8 to columns 0, 2 and 3 of the matching rate
-        ' row. Columns 7 and 8 also go into the overall totals in DataGridView3 row 0.
-        DataGridView2.Rows(indice).Cells(0).Value = (DataGridView2.Rows(indice).Cells(0).Value + DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(5).Value) * 1
-        DataGridView2.Rows(indice).Cells(2).Value = DataGridView2.Rows(indice).Cells(2).Value + (DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value * 1)
-        DataGridView2.Rows(indice).Cells(3).Value = (DataGridView2.Rows(indice).Cells(3).Value + DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(8).Value) * 1
-        DataGridView3.Rows(0).Cells(0).Value = DataGridView3.Rows(0).Cells(0).Value + (DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value * 1)
-        DataGridView3.Rows(0).Cells(1).Value = DataGridView3.Rows(0).Cells(1).Value + (DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(8).Value * 1)
+        ' Adds columns 5, 7 and 8 of the line at posizione (the newest by default), times segno, to
+        ' columns 0, 2 and 3 of the matching rate row. Columns 7 and 8 also go into the overall
+        ' totals in DataGridView3 row 0.
+        If posizione = -1 Then posizione = DataGridView1.Rows.Count - 1
+        DataGridView2.Rows(indice).Cells(0).Value = (DataGridView2.Rows(indice).Cells(0).Value + segno * DataGridView1.Rows(posizione).Cells(5).Value) * 1
+        DataGridView2.Rows(indice).Cells(2).Value = DataGridView2.Rows(indice).Cells(2).Value + (segno * DataGridView1.Rows(posizione).Cells(7).Value)
+        DataGridView2.Rows(indice).Cells(3).Value = (DataGridView2.Rows(indice).Cells(3).Value + segno * DataGridView1.Rows(posizione).Cells(8).Value) * 1
+        DataGridView3.Rows(0).Cells(0).Value = DataGridView3.Rows(0).Cells(0).Value + (segno * DataGridView1.Rows(posizione).Cells(7).Value)
+        DataGridView3.Rows(0).Cells(1).Value = DataGridView3.Rows(0).Cells(1).Value + (segno * DataGridView1.Rows(posizione).Cells(8).Value)
 
         Exit Sub
 

@@ -405,8 +405,9 @@ errore:
         Else
             Me.Button6.Enabled = False
         End If
+        aggiornatotali(DataGridView1.CurrentRow.Index, -1)
         modificariga()
-        aggiornatotali()
+        aggiornatotali(DataGridView1.CurrentRow.Index)
 
         Button2.Visible = False
 

@@ -359,11 +359,11 @@ Gestione:
     End Sub
 
     ''' <summary>
-    ''' Adds the newest DataGridView1 row to the per-rate row of DataGridView2 and to the overall
-    ''' row 0 of DataGridView3. DataGridView2 must already have rows 0 to 3. Any failure, such as a
-    ''' missing row, goes to Gestione.
+    ''' Adds the DataGridView1 row at posizione (the newest by default), times segno, to the per-rate
+    ''' row of DataGridView2 and to the overall row 0 of DataGridView3. DataGridView2 must already
+    ''' have rows 0 to 3. Any failure, such as a missing row, goes to Gestione.
     ''' </summary>
-    Private Sub aggiornatotali()  '-----aggiorna tabella divisione prezzi iva--------
+    Private Sub aggiornatotali(Optional ByVal posizione As Integer = -1, Optional ByVal segno As Integer = 1)  '-----aggiorna tabella divisione prezzi iva--------
         On Error GoTo Gestione
         ' The rate text picks the DataGridView2 row: Esente→0, 4→1, 10→2, 20→3. Any other text
         ' keeps 0, so it adds to the Esente row.
@@ -383,17 +383,18 @@ Gestione:
                 index = 3
                 KK = 20
         End Select
-        ' Column 5 of the new line goes into cell 0. With an empty DataGridView1, Rows.Count - 1
+        ' Column 5 of the line goes into cell 0. With an empty DataGridView1, Rows.Count - 1
         ' is -1 and the access raises an error.
-        DataGridView2.Rows(index).Cells(0).Value = (DataGridView2.Rows(index).Cells(0).Value + DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(5).Value) * 1
+        If posizione = -1 Then posizione = DataGridView1.Rows.Count - 1
+        DataGridView2.Rows(index).Cells(0).Value = (DataGridView2.Rows(index).Cells(0).Value + segno * DataGridView1.Rows(posizione).Cells(5).Value) * 1
         ' "* 1" makes the cell value numeric, so + adds instead of joining two strings. Column 7
         ' is the taxable amount and column 8 the VAT.
-        DataGridView2.Rows(index).Cells(2).Value = DataGridView2.Rows(index).Cells(2).Value + (DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value * 1) '---------IMPONIBILE
-        DataGridView2.Rows(index).Cells(3).Value = (DataGridView2.Rows(index).Cells(3).Value + DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(8).Value) * 1 '----------IVA
+        DataGridView2.Rows(index).Cells(2).Value = DataGridView2.Rows(index).Cells(2).Value + (segno * DataGridView1.Rows(posizione).Cells(7).Value) '---------IMPONIBILE
+        DataGridView2.Rows(index).Cells(3).Value = (DataGridView2.Rows(index).Cells(3).Value + segno * DataGridView1.Rows(posizione).Cells(8).Value) * 1 '----------IVA
         ' DataGridView3 sums columns 7 and 8 over every rate, so it always equals the sum of the
         ' DataGridView2 rows added by this routine.
-        DataGridView3.Rows(0).Cells(0).Value = DataGridView3.Rows(0).Cells(0).Value + (DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value * 1) '----------------ESENTE
-        DataGridView3.Rows(0).Cells(1).Value = DataGridView3.Rows(0).Cells(1).Value + (DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(8).Value * 1) '----------------ASSOIVA
+        DataGridView3.Rows(0).Cells(0).Value = DataGridView3.Rows(0).Cells(0).Value + (segno * DataGridView1.Rows(posizione).Cells(7).Value) '----------------ESENTE
+        DataGridView3.Rows(0).Cells(1).Value = DataGridView3.Rows(0).Cells(1).Value + (segno * DataGridView1.Rows(posizione).Cells(8).Value) '----------------ASSOIVA
 
 Gestione:
         If Err.Number <> 0 Then

@@ -385,8 +385,9 @@ chiudixerrore:
 
         End If
 
+        aggiornatotali(DataGridView1.CurrentRow.Index, -1)
         modificariga()
-        aggiornatotali()
+        aggiornatotali(DataGridView1.CurrentRow.Index)
         Button2.Visible = False
 
         Dim Tot As Double
