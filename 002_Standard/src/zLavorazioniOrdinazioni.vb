@@ -254,15 +254,9 @@ E1:
         Dim ora1 As String = "9"
 
         'INSERT
+        ' The station's owner is kept in the Access file, where the users' forms write it.
         Dim strSQL As String = "SELECT Nome FROM Utente2 WHERE 1"
-        Dim command2 As MySqlCommand
-        Dim reader2 As MySqlDataReader
-        command2 = New MySqlCommand(strSQL, objConnection)
-        reader2 = command2.ExecuteReader
-        reader2.Read()
-        ' Only the first row of Utente2 is read. With no rows, reading column 0 raises an error.
-        Dim nome As String = reader2(0)
-        reader2.Close()
+        Dim nome As String = LeggiValore(objConnectionLOC, strSQL)
 
         Dim a2 As Date = DateTimePicker2.Value
         Dim per2 As String = Principale.DataMySql(a2.Date, "D")
@@ -363,13 +357,7 @@ E1:
         Dim strSQL As String
 
         strSQL = "SELECT Nome FROM Utente2 WHERE 1"
-        Dim command8 As MySqlCommand
-        Dim reader8 As MySqlDataReader
-        command8 = New MySqlCommand(strSQL, objConnection)
-        reader8 = command8.ExecuteReader
-        reader8.Read()
-        Dim nome As String = reader8(0)
-        reader8.Close()
+        Dim nome As String = LeggiValore(objConnectionLOC, strSQL)
 
         ' Orario, Campo3, Campo5, Campo6 and Cliente keep the values set at insert.
         strSQL = "UPDATE Scadenzario SET " & "Data=@Data,Campo1=@Campo1,Campo2=@Campo2," & "Nota1=@Nota1,Nota2=@Nota2,Nota3=@Nota3,Nota4=@Nota4,Datainserimento=@Datainserimento," & "Campo4=@Campo4 WHERE ID=" & myid

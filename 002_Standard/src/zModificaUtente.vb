@@ -113,17 +113,12 @@ ErrorForm:
             objConnection.Close()
             Exit Sub
         End If
+        ' The station's owner is kept in the Access file, where the users' forms write it.
         Sql1 = "SELECT Nome FROM Utente2 WHERE ID=1"
-        Dim objCmd As New MySqlCommand(Sql1, objConnection)
-        Dim myReader As MySqlDataReader = objCmd.ExecuteReader()
-        myReader.Read()
-        NOMEORI = myReader(0)
-        myReader.Close()
+        NOMEORI = LeggiValore(objConnectionLOC, Sql1)
         If NOMEORI = ComboBox2.Text Then
             Sql1 = "UPDATE Utente2 SET Nome=@Nome WHERE ID=1"
-            Dim objCmd2 As New MySqlCommand(Sql1, objConnection)
-            objCmd2.Parameters.AddWithValue("@Nome", TextBox1.Text)
-            Dim myData2 As MySqlDataAdapter = objCmd2.ExecuteScalar
+            EseguiComando(objConnectionLOC, Sql1, TextBox1.Text)
         End If
         If TextBox3.Text <> TextBox4.Text Then
             TextBox8.Text = "Controllare la Password"
