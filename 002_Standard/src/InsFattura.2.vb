@@ -7,7 +7,7 @@ Partial Public Class InsFattura
     Dim objConnection As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Principale.TextBox5.Text & ";Persist Security Info=False")
     Dim CLIENTE() As Integer
     Dim NumeroRighe As Integer
-    Dim NumPagParziale As Integer
+    Dim NumPagParziale As Integer = 1
     Dim STARTC As Integer
     Dim ENDC As Integer
     Dim NumPagine As Integer
