@@ -773,7 +773,8 @@ Label1:
     ''' </summary>
     Private Sub merce()
         On Error GoTo Err_gestione
-        ScriviMerce(objConnection, Me, If(ComboBox2.Items.IndexOf(ComboBox2.Text) < 0, -1, FornitoriID(ComboBox2.Items.IndexOf(ComboBox2.Text))))
+        Dim fornitore As Integer = ComboBox2.Items.IndexOf(ComboBox2.Text)
+        ScriviMerce(objConnection, Me, If(fornitore < 0, -1, FornitoriID(fornitore)))
         AccodaEtichetta(objConnection, Me)
 Err_gestione:
         If Err.Number <> 0 Then SegnalaErrore(Me.Name)
