@@ -28,17 +28,16 @@ Public Class Anagrafica37
         Try
             If remota Then PassaAMySql(principale)
             EseguiSu(remota, "INSERT INTO Anagrafica (RagioneSociale,Cognome,Nome,DataNascita) VALUES ('','Rossi','Maria','1970-05-01 00:00:00')")
-            Dim evento = Sub(griglia As DataGridView, nome As String, argomenti As EventArgs) GetType(DataGridView).GetMethod(nome, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(griglia, New Object() {argomenti})
             For Each apri As Action(Of Form, DataGridView) In {
                     Sub(registro, griglia) Clic(registro, "Button5"),
-                    Sub(registro, griglia) evento(griglia, "OnCellDoubleClick", New DataGridViewCellEventArgs(2, 0))}
+                    Sub(registro, griglia) Solleva(griglia, "OnCellDoubleClick", New DataGridViewCellEventArgs(2, 0))}
                 Premi(principale, "ClientiToolStripMenuItem1")
                 Dim registro As Form = Modulo(z & "AnagraficaClienti")
                 Attendi(Function() registro.Visible)
                 ' The client's row clicked, then selected whole with Shift+Space.
                 Dim griglia As DataGridView = Casella(registro, "DataGridView1")
                 griglia.CurrentCell = griglia.Item(2, 0)
-                evento(griglia, "ProcessDataGridViewKey", New KeyEventArgs(Keys.Shift Or Keys.Space))
+                Solleva(griglia, "ProcessDataGridViewKey", New KeyEventArgs(Keys.Shift Or Keys.Space))
                 Assert.AreEqual(1, griglia.SelectedRows.Count)
                 apri(registro, griglia)
                 Dim scheda As Form = Modulo(z & "SchedaCliente")

@@ -506,7 +506,7 @@ Public Class Documenti
     ' A row of the grid clicked with the left button, as the user clicks it.
     Private Shared Sub Clicca(ByVal griglia As DataGridView, ByVal riga As Integer)
         griglia.CurrentCell = griglia.Rows(riga).Cells(0)
-        GetType(Control).GetMethod("OnMouseClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(griglia, {New MouseEventArgs(MouseButtons.Left, 1, 10, 10, 0)})
+        Solleva(griglia, "OnMouseClick", New MouseEventArgs(MouseButtons.Left, 1, 10, 10, 0))
     End Sub
 
     ' The cups-pdf printer set up to write its PDFs in a fresh folder, which is returned, once the

@@ -294,7 +294,7 @@ Public Class FatturePA
             Assert.AreEqual("1/PA|Comune di Roma", elenco.Item(4, 0).Value & "|" & elenco.Item(6, 0).Value)
             ' The saved document loaded back from the list (double click, answered Yes).
             elenco.CurrentCell = elenco.Item(1, 0)
-            GetType(DataGridView).GetMethod("OnCellDoubleClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(elenco, New Object() {New DataGridViewCellEventArgs(1, 0)})
+            Solleva(elenco, "OnCellDoubleClick", New DataGridViewCellEventArgs(1, 0))
             Dim righe As DataGridView = Casella(fast, "DataGridView1")
             Assert.AreEqual("Montatura Aurora|Lenti progressive|Comune di Roma", righe.Item(3, 0).Value & "|" & righe.Item(3, 1).Value & "|" & Casella(fast, "TextBox54").Text)
             ' GENERA FILE XML from the list: the XML written again and archived under its year and month.
@@ -556,14 +556,14 @@ Public Class FatturePA
     Private Sub Lascia(ByVal form As Form, ByVal nome As String, ByVal testo As String)
         Dim box As Control = Casella(form, nome)
         box.Text = testo
-        GetType(Control).GetMethod("OnLeave", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(box, New Object() {EventArgs.Empty})
+        Solleva(box, "OnLeave")
     End Sub
 
     ' A row of the grid clicked, as its user clicks it.
     Private Sub Seleziona(ByVal form As Form, ByVal nome As String, ByVal riga As Integer)
         Dim griglia As DataGridView = Casella(form, nome)
         griglia.CurrentCell = griglia.Item(1, riga)
-        GetType(DataGridView).GetMethod("OnCellClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(griglia, New Object() {New DataGridViewCellEventArgs(1, riga)})
+        Solleva(griglia, "OnCellClick", New DataGridViewCellEventArgs(1, riga))
     End Sub
 
     ' A timer that answers the folder dialogs with the folder they propose (OK) and the file

@@ -45,7 +45,7 @@ Public Class FattureRicevute36
             Attendi(Function() lista.Visible)
             Dim fatture As DataGridView = Casella(lista, "DataGridView4")
             fatture.CurrentCell = fatture.Rows(0).Cells(0)
-            GetType(DataGridView).GetMethod("OnMouseClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(fatture, {New MouseEventArgs(MouseButtons.Left, 1, 10, 30, 0)})
+            Solleva(fatture, "OnMouseClick", New MouseEventArgs(MouseButtons.Left, 1, 10, 30, 0))
             Dim righe As DataGridView = Casella(lista, "DataGridView1")
             Dim iva As DataGridView = Casella(lista, "DataGridView2")
             Dim totali As DataGridView = Casella(lista, "DataGridView3")

@@ -594,7 +594,7 @@ Public Class Fornitori
     ' A row of a list clicked, as its user clicks it.
     Private Shared Sub Clicca(ByVal griglia As DataGridView, ByVal riga As Integer)
         griglia.CurrentCell = griglia.Rows(riga).Cells(1)
-        GetType(DataGridView).GetMethod("OnCellClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(griglia, New Object() {New DataGridViewCellEventArgs(1, riga)})
+        Solleva(griglia, "OnCellClick", New DataGridViewCellEventArgs(1, riga))
         Application.DoEvents()
     End Sub
 
@@ -605,7 +605,7 @@ Public Class Fornitori
             Programma.Premi(form, pulsante)
         Else
             ' Button.PerformClick needs the button on screen; the click itself is what the user gives.
-            GetType(Button).GetMethod("OnClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(controllo, New Object() {EventArgs.Empty})
+            Solleva(controllo, "OnClick")
         End If
         Application.DoEvents()
     End Sub

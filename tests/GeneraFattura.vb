@@ -116,7 +116,7 @@ Public Class GeneraFattura
         Assert.AreEqual(Now.Year & "|1|" & destinatario, String.Join("|", griglia.Rows(0).Cells(0).Value, griglia.Rows(0).Cells(3).Value, griglia.Rows(0).Cells(griglia.ColumnCount - 1).Value))
         For volta As Integer = 1 To 2
             griglia.CurrentCell = griglia.Rows(0).Cells(0)
-            GetType(Control).GetMethod("OnMouseClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(griglia, {New MouseEventArgs(MouseButtons.Left, 1, 10, 10, 0)})
+            Solleva(griglia, "OnMouseClick", New MouseEventArgs(MouseButtons.Left, 1, 10, 10, 0))
         Next
         Assert.AreEqual(righe, CType(Casella(lista, "DataGridView1"), DataGridView).RowCount)
         Assert.AreEqual(4, CType(Casella(lista, "DataGridView2"), DataGridView).RowCount)
@@ -130,7 +130,7 @@ Public Class GeneraFattura
         If combo.SelectedIndex <> 0 Then
             combo.SelectedIndex = 0
         Else
-            GetType(ComboBox).GetMethod("OnSelectedIndexChanged", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(combo, {EventArgs.Empty})
+            Solleva(combo, "OnSelectedIndexChanged")
         End If
     End Sub
 

@@ -54,7 +54,7 @@ Public Class ModificaDDT36
     Private Shared Sub Cambia(ByVal ddt As Form, ByVal riga As Integer, ByVal quantita As String, ByVal prezzo As String)
         Dim righe As DataGridView = Casella(ddt, "DataGridView1")
         righe.CurrentCell = righe.Rows(riga).Cells(0)
-        GetType(DataGridView).GetMethod("OnCellClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(righe, {New DataGridViewCellEventArgs(0, riga)})
+        Solleva(righe, "OnCellClick", New DataGridViewCellEventArgs(0, riga))
         Casella(ddt, "TextBox10").Text = quantita
         Casella(ddt, "TextBox12").Text = prezzo
         Clic(ddt, "Button2")

@@ -45,9 +45,11 @@ Friend Module Programma
         Return form
     End Function
 
-    ' One of the form's events raised (OnLoad, OnShown), as the screen raises it.
-    Sub Solleva(ByVal form As Form, ByVal evento As String)
-        GetType(Form).GetMethod(evento, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(form, New Object() {EventArgs.Empty})
+    ' One of a control's events raised through its On... method (a form's OnLoad, OnShown, a grid's
+    ' OnCellClick ...), as the screen raises it, with argomenti (EventArgs.Empty when none).
+    Sub Solleva(ByVal controllo As Control, ByVal evento As String, Optional ByVal argomenti As EventArgs = Nothing)
+        argomenti = If(argomenti, EventArgs.Empty)
+        controllo.GetType().GetMethod(evento, BindingFlags.Instance Or BindingFlags.NonPublic, Nothing, {argomenti.GetType()}, Nothing).Invoke(controllo, {argomenti})
     End Sub
 
     ' A control, menu item, component or field of the form, by its name.
@@ -192,7 +194,7 @@ Friend Module Programma
         remoto.GetType().GetMethod("InsNuovo", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(remoto, Nothing)
         remoto.Close()
         remoto = Apri("ServerRemoto")
-        GetType(Button).GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Casella(remoto, "Button4"), New Object() {EventArgs.Empty})
+        Solleva(Casella(remoto, "Button4"), "OnClick")
         remoto.Close()
         Risposta = domanda
     End Sub
@@ -312,6 +314,15 @@ Friend Module Programma
         Return Directory.GetFiles(cartella, "*.pdf", SearchOption.AllDirectories)
     End Function
 
+    ' The text of a PDF as pdftotext -layout gives it (its pages parted by form feeds).
+    Function TestoPdf(ByVal pdf As String) As String
+        Using p As Process = Process.Start(New ProcessStartInfo("pdftotext", "-layout """ & pdf & """ -") With {
+            .UseShellExecute = False, .RedirectStandardOutput = True, .StandardOutputEncoding = System.Text.Encoding.UTF8})
+            TestoPdf = p.StandardOutput.ReadToEnd()
+            p.WaitForExit()
+        End Using
+    End Function
+
     ' Waits until the printer's queue is empty (CUPS's active jobs, asked through libcups as lpstat -o asks).
     Sub CodaVuota()
         For i As Integer = 1 To 300
@@ -348,7 +359,7 @@ Friend Module Programma
         If combo.SelectedIndex <> indice Then
             combo.SelectedIndex = indice
         Else
-            GetType(ComboBox).GetMethod("OnSelectedIndexChanged", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(combo, {EventArgs.Empty})
+            Solleva(combo, "OnSelectedIndexChanged")
         End If
     End Sub
 

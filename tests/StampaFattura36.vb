@@ -1,4 +1,3 @@
-Imports System.Text
 Imports NUnit.Framework
 
 ' Emetti Fattura on a newly opened form, with no preview looked at first: EMETTI, the two copies
@@ -39,12 +38,7 @@ Public Class StampaFattura36
         End Try
         Assert.AreEqual(2, pdf.Length)
         For Each copia As String In pdf
-            Dim testo As String
-            Using p As Process = Process.Start(New ProcessStartInfo("pdftotext", "-layout """ & copia & """ -") With {
-                .UseShellExecute = False, .RedirectStandardOutput = True, .StandardOutputEncoding = Encoding.UTF8})
-                testo = p.StandardOutput.ReadToEnd()
-                p.WaitForExit()
-            End Using
+            Dim testo As String = TestoPdf(copia)
             Assert.AreEqual(1, testo.TrimEnd().Split(ChrW(12)).Length, testo)
             StringAssert.IsMatch(" 1/1 ", testo)
             StringAssert.IsMatch("Montatura .* 50,00 .* 100,00", testo)

@@ -1,4 +1,3 @@
-Imports System.Text
 Imports NUnit.Framework
 
 ' A print holds its whole page, as the preview shows it: Prima Nota's print, made by its preview's print
@@ -28,12 +27,7 @@ Public Class StampaPagina
             Esci(principale)
         End Try
         Assert.AreEqual(1, pdf.Length)
-        Dim testo As String
-        Using p As Process = Process.Start(New ProcessStartInfo("pdftotext", "-layout """ & pdf(0) & """ -") With {
-            .UseShellExecute = False, .RedirectStandardOutput = True, .StandardOutputEncoding = Encoding.UTF8})
-            testo = p.StandardOutput.ReadToEnd()
-            p.WaitForExit()
-        End Using
+        Dim testo As String = TestoPdf(pdf(0))
         StringAssert.IsMatch("Vendita occhiali .* 122,00", testo)
         StringAssert.IsMatch("Luce .* 50,00", testo)
         StringAssert.IsMatch("Totale € +72 +Iva € +15,84", testo)

@@ -61,7 +61,7 @@ Public Class Utente37
             Clic(lavori, "Button2")
             Dim elenco As DataGridView = Casella(lavori, "DataGridView4")
             elenco.CurrentCell = elenco.Rows(0).Cells(1)
-            GetType(DataGridView).GetMethod("OnMouseClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(elenco, {New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0)})
+            Solleva(elenco, "OnMouseClick", New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))
             Casella(lavori, "TextBox9").Text = "Lenti progressive pronte"
             Clic(lavori, "Button2")
             Assert.AreEqual({"La rata è stata inserita.", "La scadenza è stata modificata."}, messaggi.ToArray())

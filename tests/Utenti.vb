@@ -541,7 +541,7 @@ Public Class Utenti
             Attendi(Function() registro.Visible)
             Dim nome As RadioButton = Casella(registro, "RadioButton3")
             nome.Checked = True
-            GetType(Control).GetMethod("OnMouseClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(nome, New Object() {New MouseEventArgs(MouseButtons.Left, 1, 2, 2, 0)})
+            Solleva(nome, "OnMouseClick", New MouseEventArgs(MouseButtons.Left, 1, 2, 2, 0))
             registro.Close()
             Premi(principale, "ClientiToolStripMenuItem1")
             registro = Modulo("AnagraficaClienti")
@@ -964,7 +964,7 @@ Public Class Utenti
     Private Shared Sub Scegli(ByVal form As Form, ByVal riga As Integer)
         Dim griglia As DataGridView = Casella(form, "DataGridView1")
         griglia.CurrentCell = griglia(0, riga)
-        GetType(DataGridView).GetMethod("OnCellClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(griglia, New Object() {New DataGridViewCellEventArgs(0, riga)})
+        Solleva(griglia, "OnCellClick", New DataGridViewCellEventArgs(0, riga))
     End Sub
 
     ' The switch to MariaDB (PassaAMySql), the remote database's own rows put in, the messages of the switch dropped.

@@ -109,7 +109,7 @@ Public Class Vendite
             Assert.AreEqual(2, vendite.RowCount)
             Assert.AreEqual("250|200|0|50", String.Join("|", {"TextBox1", "TextBox2", "TextBox3", "TextBox4"}.Select(Function(n) Casella(form, n).Text)))
             vendite.CurrentCell = vendite.Rows(0).Cells(2)
-            vendite.GetType().GetMethod("OnMouseClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(vendite, {New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)})
+            Solleva(vendite, "OnMouseClick", New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0))
             Assert.AreEqual("2|100", Casella(form, "TextBox21").Text & "|" & Casella(form, "TextBox20").Text)
             Casella(form, "TextBox21").Text = "1"
             CType(Casella(form, "RadioButton5"), RadioButton).Checked = True
@@ -187,7 +187,7 @@ Public Class Vendite
             Next
             Dim righe As DataGridView = Casella(form, "DataGridView1")
             righe.CurrentCell = righe.Rows(1).Cells(2)
-            righe.GetType().GetMethod("OnMouseClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(righe, {New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)})
+            Solleva(righe, "OnMouseClick", New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0))
             Assert.AreEqual("Affitto", Casella(form, "TextBox3").Text)
             Casella(form, "TextBox5").Text = "60,00"
             Clic(form, "Button2") ' Modifica
