@@ -594,16 +594,6 @@ Public Class Magazzino
         "INSERT INTO Materiale (Nome,CodInterno,PrezzoV,PrezzoA,Merce,IVAConsigliata) VALUES ('RB2140','RB1',130,60,1,'22'),('Astuccio','AS1',5,1,2,'22');" &
         "INSERT INTO Movimenti (Merce,Data,Tipologia,Quantita,Magazzino1,Magazzino2) VALUES (1,'2026-01-10','CARICO',5,1,1),(2,'2026-01-10','CARICO',8,1,1)"
 
-    ' The program started on fresh databases and logged in; on MariaDB after the switch when remota.
-    Private Shared Function AccediSu(ByVal messaggi As List(Of String), ByVal remota As Boolean) As Form
-        Dim principale As Form = Accedi(messaggi)
-        If remota Then
-            PassaAMySql(principale)
-            messaggi.Clear()
-        End If
-        Return principale
-    End Function
-
     ' Two warehouses, an item, and a received invoice of three lines: the item, a new code, a
     ' transport without code.
     Private Shared Function FatturaRicevuta() As String

@@ -171,14 +171,4 @@ Public Class Magazzino32
         Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
     End Sub
 
-    ' The program started on fresh databases and logged in; on MariaDB after the switch when remota.
-    Private Shared Function AccediSu(ByVal messaggi As List(Of String), ByVal remota As Boolean) As Form
-        Dim principale As Form = Accedi(messaggi)
-        If remota Then
-            PassaAMySql(principale)
-            messaggi.Clear()
-        End If
-        Return principale
-    End Function
-
 End Class

@@ -172,6 +172,16 @@ Friend Module Programma
         End Try
     End Sub
 
+    ' The program started on fresh databases and logged in; on MariaDB after the switch when remota.
+    Function AccediSu(ByVal messaggi As List(Of String), ByVal remota As Boolean) As Form
+        Dim principale As Form = Accedi(messaggi)
+        If remota Then
+            PassaAMySql(principale)
+            messaggi.Clear()
+        End If
+        Return principale
+    End Function
+
     ' The switch to the MySQL mode through Opzioni > Server Remoto (ServerRemoto's own code), on a
     ' remote database made afresh from the shipped schemas (MariaDB of stubs/mariadb, 127.0.0.1,
     ' contabilita, ottica/ottica): the row that IDENTIFICA and ATTIVA write (InsNuovo), then MODIFICA,
