@@ -8,9 +8,8 @@ Partial Public Class AggiornamentoListini
 #Region "MARCHON"
 
   Private Sub Button98_Click(sender As System.Object, e As System.EventArgs) Handles Button98.Click
-    FolderBrowserDialog1.ShowDialog()
-    ' An empty path means the folder dialog was cancelled, so nothing is downloaded.
-    If Not FolderBrowserDialog1.SelectedPath = "" Then
+    ' Nothing is downloaded unless a folder is confirmed in the dialog.
+    If FolderBrowserDialog1.ShowDialog() = System.Windows.Forms.DialogResult.OK AndAlso Not FolderBrowserDialog1.SelectedPath = "" Then
       MsgBox("Download Avviato. Attendere il messaggio di fine operazione.", MsgBoxStyle.Information)
       ' DownloadFile is synchronous and blocks the form until the file is written, so the
       ' following message appears only after the transfer.
@@ -56,7 +55,7 @@ Partial Public Class AggiornamentoListini
   End Sub
 
   Private Sub BackgroundWorker20_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker20.DoWork
-    Me.WebBrowser20.Navigate("http://www.lookocchiali.it/")
+    Me.Invoke(New MethodInvoker(Sub() Me.WebBrowser20.Navigate("http://www.lookocchiali.it/")))
     CaricaDatiLookOcchiali()
 
   End Sub
@@ -103,14 +102,15 @@ Partial Public Class AggiornamentoListini
     objAdapt = objCmdDel.ExecuteScalar()
     'Leggiamo il lotto di file
     oRead = File.OpenText(PercorsoFile)
+    Try
     While oRead.Peek <> -1
       stringa = oRead.ReadLine
       ' The first line shorter than 10 chars is taken as the end of the data and stops the read.
-      ' Lines of 10 to 70 chars are skipped without stopping.
+      ' Lines of 10 to 98 chars are skipped without stopping.
       If stringa.Length < 10 Then
         Exit While
       End If
-      If stringa.Length > 70 Then
+      If stringa.Length > 98 Then
         ' Fixed-width record: CODEST is chars 0-18, CODBAR chars 19-31 (13 digits), then model,
         ' colour, sizes and line at fixed offsets. Moving any offset shifts every field read after
         ' it.
@@ -148,7 +148,9 @@ Partial Public Class AggiornamentoListini
         End If
       End If
     End While
+    Finally
     oRead.Close()
+    End Try
     If objConnectionLOC.State = ConnectionState.Open Then
       objConnectionLOC.Close()
     End If
@@ -184,7 +186,7 @@ Partial Public Class AggiornamentoListini
   End Sub
 
   Private Sub BackgroundWorker21_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker21.DoWork
-    Me.WebBrowser21.Navigate("http://www.snobmilano.com/")
+    Me.Invoke(New MethodInvoker(Sub() Me.WebBrowser21.Navigate("http://www.snobmilano.com/")))
     CaricaDatiSnobMilano()
   End Sub
 
@@ -242,6 +244,7 @@ Partial Public Class AggiornamentoListini
       sConnectionString = "Provider=Microsoft.ACE.OLEDB.12.0;Data Source=" & PercorsoFile & ";Extended Properties=""Excel 12.0;HDR=YES"""
     End If
     Dim objConn As New OleDbConnection(sConnectionString)
+    Try
     If objConn.State = ConnectionState.Closed Then
       objConn.Open()
     End If
@@ -295,10 +298,12 @@ Partial Public Class AggiornamentoListini
       Next
       rs2.Close()
     End If
+    Finally
     ' The Excel connection is closed before the database connection.
     If objConn.State = ConnectionState.Open Then
       objConn.Close()
     End If
+    End Try
     If objConnectionLOC.State = ConnectionState.Open Then
       objConnectionLOC.Close()
     End If
@@ -320,7 +325,7 @@ Partial Public Class AggiornamentoListini
   End Sub
 
   Private Sub BackgroundWorker22_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker22.DoWork
-    Me.WebBrowser22.Navigate("http://www.Kering.com/")
+    Me.Invoke(New MethodInvoker(Sub() Me.WebBrowser22.Navigate("http://www.Kering.com/")))
     CaricaDatiKering()
   End Sub
 
@@ -370,6 +375,7 @@ Partial Public Class AggiornamentoListini
       sConnectionString = "Provider=Microsoft.ACE.OLEDB.12.0;Data Source=" & PercorsoFile & ";Extended Properties=""Excel 12.0;HDR=YES"""
     End If
     Dim objConn As New OleDbConnection(sConnectionString)
+    Try
     If objConn.State = ConnectionState.Closed Then
       objConn.Open()
     End If
@@ -418,9 +424,11 @@ Partial Public Class AggiornamentoListini
       Next
       rs2.Close()
     End If
+    Finally
     If objConn.State = ConnectionState.Open Then
       objConn.Close()
     End If
+    End Try
     If objConnectionLOC.State = ConnectionState.Open Then
       objConnectionLOC.Close()
     End If
@@ -458,6 +466,7 @@ Partial Public Class AggiornamentoListini
     Dim objCmdDel As New OleDbCommand("DELETE * FROM Marchon", objConnectionLOC)
     Dim objAdapt As OleDbDataAdapter = objCmdDel.ExecuteScalar()
     Dim objConn As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & PercorsoFile & ";Persist Security Info=False")
+    Try
     objConn.Open()
     Dim rs As OleDbDataReader = New OleDbCommand("SELECT * FROM Marchon", objConn).ExecuteReader
     While rs.Read()
@@ -469,7 +478,9 @@ Partial Public Class AggiornamentoListini
       Dim objAdaptP1 As OleDbDataAdapter = myOleDbCommand.ExecuteScalar()
     End While
     rs.Close()
+    Finally
     objConn.Close()
+    End Try
     If objConnectionLOC.State = ConnectionState.Open Then
       objConnectionLOC.Close()
     End If
@@ -480,12 +491,12 @@ Partial Public Class AggiornamentoListini
 #Region "Vespa e Trevi Coliseum"
 
   Private Sub BackgroundWorker23_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker23.DoWork
-    Me.WebBrowser23.Navigate("http://www.vespa.com/")
+    Me.Invoke(New MethodInvoker(Sub() Me.WebBrowser23.Navigate("http://www.vespa.com/")))
     CaricaDatiVespa()
   End Sub
 
   Private Sub BackgroundWorker24_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker24.DoWork
-    Me.WebBrowser24.Navigate("http://www.trevicoliseum.it/")
+    Me.Invoke(New MethodInvoker(Sub() Me.WebBrowser24.Navigate("http://www.trevicoliseum.it/")))
     CaricaDatiTreviColiseum()
   End Sub
 
