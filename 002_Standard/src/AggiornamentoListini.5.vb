@@ -33,7 +33,7 @@ Partial Public Class AggiornamentoListini
             End If
         Catch ex As Exception
             ' When the probe fails after opening, the connection may still be open, so it is only
-            ' opened if closed. The create runs outside any Try, so a failed create propagates to
+            ' opened if closed. The create has no Catch of its own, so a failed create propagates to
             ' the caller.
             If objConnectionLOC.State = ConnectionState.Closed Then
                 objConnectionLOC.Open()
@@ -49,14 +49,16 @@ Partial Public Class AggiornamentoListini
 
             Dim CreaTabella As OleDbCommand
             Dim RispostaLOC As OleDbDataAdapter
-            CreaTabella = New OleDbCommand(sql, objConnectionLOC)
-            ' A CREATE TABLE returns no rows. This call is made only to run the statement.
-            RispostaLOC = CreaTabella.ExecuteScalar()
-
-            ' The connection is closed on both paths, so it is never left open after the check.
-            If objConnectionLOC.State = ConnectionState.Open Then
-                objConnectionLOC.Close()
-            End If
+            Try
+                CreaTabella = New OleDbCommand(sql, objConnectionLOC)
+                ' A CREATE TABLE returns no rows. This call is made only to run the statement.
+                RispostaLOC = CreaTabella.ExecuteScalar()
+            Finally
+                ' The connection is closed on both paths, so it is never left open after the check.
+                If objConnectionLOC.State = ConnectionState.Open Then
+                    objConnectionLOC.Close()
+                End If
+            End Try
         End Try
     End Sub
     ''' <summary>
