@@ -456,7 +456,14 @@ Partial Public Class AggiornamentoListini
     ''' </summary>
     Private Sub RicavaNomeFoglio(ByVal Percorsofile As String)
         Dim excelapp As New Application()
-        Dim workbook As Workbook = excelapp.Workbooks.Open(Percorsofile)
+        Dim workbook As Workbook = Nothing
+        Try
+            workbook = excelapp.Workbooks.Open(Percorsofile)
+        Catch
+            excelapp.Quit()
+            releaseObject(excelapp)
+            Throw
+        End Try
         ' Only the first worksheet is read. Exit For stops the loop after the first name.
         For Each ws As Worksheet In workbook.Worksheets
             Foglio = ws.Name.ToString
