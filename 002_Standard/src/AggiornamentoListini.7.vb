@@ -99,6 +99,7 @@ Partial Public Class AggiornamentoListini
         Dim objCmdLink As New OleDbCommand(Query, objConnectionLOC)
         Dim objDaLink As OleDbDataAdapter = objCmdLink.ExecuteScalar
         oRead = IO.File.OpenText(PercorsoFile)
+        Try
         ' The first line is a header and is discarded.
         oRead.ReadLine()
         While oRead.Peek <> -1
@@ -109,7 +110,8 @@ Partial Public Class AggiornamentoListini
                 Exit While
             End If
             ' Lines are fixed width and must reach at least 99 characters, the end of the selling
-            ' price, or Substring throws.
+            ' price; a shorter one is passed over.
+            If stringa.Length < 99 Then Continue While
             Linea = stringa.Substring(0, 3)
             ' A code without a case keeps the raw three-character code as the line name.
             Select Case Linea
@@ -218,8 +220,10 @@ Partial Public Class AggiornamentoListini
                 Dim objDaLink2 As OleDbDataAdapter = objCmdLink2.ExecuteScalar
             End If
         End While
-        oRead.Close()
-        If Me.objConnectionLOC.State = ConnectionState.Open Then Me.objConnectionLOC.Close()
+        Finally
+            oRead.Close()
+            If Me.objConnectionLOC.State = ConnectionState.Open Then Me.objConnectionLOC.Close()
+        End Try
     End Sub
 
     ''' <summary>
