@@ -149,6 +149,7 @@ Partial Public Class AggiornamentoListini
         Dim objCmd As New OleDbCommand(SQL, objConnectionLOC)
         Dim objnonquery As OleDbDataAdapter = objCmd.ExecuteScalar()
         oRead = File.OpenText(PercorsoFile)
+        Try
         ' The first line of this file is a header and is skipped.
         oRead.ReadLine()
         While oRead.Peek <> -1
@@ -157,6 +158,7 @@ Partial Public Class AggiornamentoListini
             ' ignored. Otherwise, the fixed offsets below need a line of at least 100 characters,
             ' because Tipologia is read at position 99.
             If stringa.Length < 10 Then Exit While
+            If stringa.Length < 100 Then Continue While
             ' The colour is stored in parentheses with trailing spaces trimmed, so "NERO" plus
             ' padding becomes "(NERO)".
             Colore = "(" & stringa.Substring(52, 15).TrimEnd(" ") & ")"
@@ -187,8 +189,10 @@ Partial Public Class AggiornamentoListini
                 Dim objApp As OleDbDataAdapter = objComm.ExecuteScalar()
             End If
         End While
+        Finally
         oRead.Close()
         If objConnectionLOC.State = ConnectionState.Open Then objConnectionLOC.Close()
+        End Try
     End Sub
 
     Private Sub Button14_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button14.Click
@@ -243,6 +247,7 @@ Partial Public Class AggiornamentoListini
         Dim objCmd As New OleDbCommand(SQL, objConnectionLOC)
         Dim objnonquery As OleDbDataAdapter = objCmd.ExecuteScalar()
         oRead = File.OpenText(PercorsoFile)
+        Try
         ' Unlike the other format, this file has no header line, so the first line is already
         ' data.
         While oRead.Peek <> -1
@@ -250,6 +255,7 @@ Partial Public Class AggiornamentoListini
             ' The offsets below need a line of at least 99 characters, because the second price
             ' ends at position 99.
             If stringa.Length < 10 Then Exit While
+            If stringa.Length < 99 Then Continue While
             ' This barcode is 13 characters long, one more than in the other format.
             CODBAR = stringa.Substring(19, 13)
             Modello = stringa.Substring(46, 5)
@@ -304,8 +310,10 @@ Partial Public Class AggiornamentoListini
                 Dim objApp As OleDbDataAdapter = objComm.ExecuteScalar()
             End If
         End While
+        Finally
         oRead.Close()
         If objConnectionLOC.State = ConnectionState.Open Then objConnectionLOC.Close()
+        End Try
     End Sub
 
     Private Sub Button12_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button12.Click
