@@ -70,7 +70,9 @@ Partial Public Class AnagraficaClienti
         ' When the logo file exists it fills x 60 to 260, so the header text moves to x 270;
         ' otherwise the text starts at x 60 where the logo would be.
         If IO.File.Exists(LogoPath) Then
-            e.Graphics.DrawImage(Image.FromFile(LogoPath), 60, 20, 200, 100)
+            Dim Logo As Image = Image.FromFile(LogoPath)
+            e.Graphics.DrawImage(Logo, 60, 20, 200, 100)
+            Logo.Dispose()
 
             TestoPass = Reader.Item(1).ToString
 
@@ -128,6 +130,9 @@ Partial Public Class AnagraficaClienti
         If objConnection.State = ConnectionState.Open Then
             objConnection.Close()
         End If
+        fonte.Dispose()
+        Font1.Dispose()
+        Font2.Dispose()
 
 
     End Sub
@@ -400,7 +405,7 @@ Partial Public Class AnagraficaClienti
         If RadioButton20.Checked = True Then
             If TextBox1.Text = "*Mostra Tutti*" Then
                 CampoRicerca = "ID"
-                Testo1 = " "
+                Testo1 = ""
             Else
                 If Not IsNumeric(TextBox1.Text) Then
                     TextBox1.Text = 0
@@ -504,6 +509,12 @@ Partial Public Class AnagraficaClienti
 L0:
         ' The normal path also reaches L0, but with Err.Number 0 nothing is shown or logged.
         If Err.Number <> 0 Then
+            If Reader IsNot Nothing AndAlso Not Reader.IsClosed Then
+                Reader.Close()
+            End If
+            If objConnection.State = ConnectionState.Open Then
+                objConnection.Close()
+            End If
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
 
             'Log
