@@ -105,7 +105,7 @@ Partial Public Class AnagraficaClienti
             'CODICE cliente, e abilito ricerca per codice, disabilito quella per nome
             If TextBox1.Text = "*Mostra Tutti*" Then
                 Colonna = "ID"
-                stringa_find = " "
+                stringa_find = ""
             Else
                 ' Text that is not numeric is replaced by 0, both in the box and in the query,
                 ' before it is put into the SQL.
@@ -205,12 +205,12 @@ Partial Public Class AnagraficaClienti
 
         End If
 
-        If objConnection.State = ConnectionState.Open Then
-            objConnection.Close()
-        End If
 ' Any runtime error above jumps here. It shows a message and appends one line to Error.log in the
 ' application folder.
 Err_Renamed:
+        If objConnection.State = ConnectionState.Open Then
+            objConnection.Close()
+        End If
         If Err.Number <> 0 Then
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             IO.File.AppendAllText(Application.StartupPath & "\Error.log", Date.Now.Day.ToString() & "/" & Date.Now.Month.ToString() & "/" & Date.Now.Year.ToString() & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
@@ -276,6 +276,7 @@ Err_Renamed:
                 objDataReader5.Close()
                 objDataReader4.Close()
                 If ContaDettagli > 0 Then
+                    objDataReader2.Close()
                     Return True
                 End If
             End If
