@@ -340,12 +340,12 @@ esci_qua:                       If TelCell <> "" Then If TelCell.Contains(":+39"
         sql = sql + "Tel1,Tel2,Fax1,Fax2,Cell1,Cell2,"
         sql = sql + "Nota1,Nota2,Nota3,Nota4,Data,ResProvincia,DomProvincia)"
         sql = sql + " VALUES (?,?,?,"
-        sql = sql + "'',#" + Date.Today.Date + "#,'','','','','',"
+        sql = sql + "'',#" + Date.Today.ToString("MM'/'dd'/'yyyy", System.Globalization.CultureInfo.InvariantCulture) + "#,'','','','','',"
         sql = sql + "'','','','','','','','','',"
         ' The positional values go RagioneSociale, Cognome, Nome, then Tel1=TelHome, Tel2=TelWork,
         ' Cell1=TelCell, Cell2=TelCell. The AddWithValue calls below must keep that order.
         sql = sql + "?,?,'','',?,?,"
-        sql = sql + "'Contantto importato da rubrica telefonica.','','','',#" + Date.Now.Date + "#,'','')"
+        sql = sql + "'Contantto importato da rubrica telefonica.','','','',#" + Date.Now.Date.ToString("MM'/'dd'/'yyyy", System.Globalization.CultureInfo.InvariantCulture) + "#,'','')"
         query = New System.Data.OleDb.OleDbCommand(sql, objConnection)
         query.Parameters.AddWithValue("?", RagCli)
         query.Parameters.AddWithValue("?", CognomeCli)
@@ -381,9 +381,9 @@ esci_qua:                       If TelCell <> "" Then If TelCell.Contains(":+39"
             Dim Note As String = ""
             Dim SMSCompleanno As String = ""
             Dim bolcont As Boolean = True
-            ' The dialog result is not checked. The export runs whenever SelectedPath names an
+            ' The export runs only when the dialog is confirmed and SelectedPath names an
             ' existing folder.
-            FolderBrowserDialog2.ShowDialog()
+            If FolderBrowserDialog2.ShowDialog() <> Windows.Forms.DialogResult.OK Then Exit Sub
             If System.IO.Directory.Exists(FolderBrowserDialog2.SelectedPath) Then
                 For I = 0 To DataGridView1.RowCount - 1
                     Nome = DataGridView1.Item(3, I).Value
