@@ -202,16 +202,16 @@ Partial Public Class AnagraficaClienti
             ' Nota1 to Nota4 clauses carry the search.
             Campo = "Cognome" 'messo cosi per non andare in errore perchè la tabella deve avere un campo non nota
             ' Quotes are doubled so text such as D'Angelo doesn't end the SQL literal early.
-            NotaMemo = " AND Nota1 LIKE '%" & TestoCerca.Replace("'", "''") & "%' "
+            NotaMemo = " AND (Nota1 LIKE '%" & TestoCerca.Replace("'", "''") & "%' "
             NotaMemo = NotaMemo & " OR Nota2 LIKE '%" & TestoCerca.Replace("'", "''") & "%' "
             NotaMemo = NotaMemo & " OR Nota3 LIKE '%" & TestoCerca.Replace("'", "''") & "%' "
-            NotaMemo = NotaMemo & " OR Nota4 LIKE '%" & TestoCerca.Replace("'", "''") & "%' "
+            NotaMemo = NotaMemo & " OR Nota4 LIKE '%" & TestoCerca.Replace("'", "''") & "%') "
             TestoCerca = ""
         End If
         If RadioButton20.Checked = True Then
             If TextBox1.Text = "*Mostra Tutti*" Then
                 Campo = "ID"
-                TestoCerca = " "
+                TestoCerca = ""
             Else
                 ' The box text is pasted into the SQL unquoted, so anything that isn't a number is
                 ' replaced with 0 first.
@@ -307,6 +307,7 @@ MyErrorHandler:
         Dim objWriter As New System.IO.StreamWriter(Application.StartupPath & "\Error.log", True)
         objWriter.WriteLine(DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
         objWriter.Close()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
         Exit Sub
     End Sub
 
