@@ -48,9 +48,10 @@ Public Class AnagraficaFornitori
                 ' read.
                 If Valore <> "Listini" And Not Valore.Contains("Copy") Then ' Se il titolo contiene Copy (copia) la esclude
                     strlista = "SELECT Fornitore FROM " & Valore
-                    Dim objCommandV As New OleDbCommand(strlista, objConnectionDB2)
-                    Dim Reader1 As OleDbDataReader = objCommandV.ExecuteReader
+                    Dim Reader1 As OleDbDataReader = Nothing
                     Try
+                        Dim objCommandV As New OleDbCommand(strlista, objConnectionDB2)
+                        Reader1 = objCommandV.ExecuteReader
                         ' Only the first row's Fornitore is read, so every row of a table is taken
                         ' to share one supplier.
                         Reader1.Read()
@@ -78,22 +79,25 @@ Public Class AnagraficaFornitori
                             ' DataNascita and Data both get today's date. Every other text field
                             ' is an empty string, and the 33 values must stay in step with the 33
                             ' columns.
-                            strlista += "VALUES ('" & strrase1.Replace("'", "''") & "','','','',#" & Date.Now.Date & "#,"
+                            strlista += "VALUES ('" & strrase1.Replace("'", "''") & "','','','',#" & Date.Now.Date.ToString("MM/dd/yyyy", System.Globalization.CultureInfo.InvariantCulture) & "#,"
                             strlista += "'','','','','',"
                             strlista += "'','','','','',"
                             strlista += "'','','','','',"
                             strlista += "'','','','','',"
-                            strlista += "'','','','',#" & Date.Now.Date & "#,"
+                            strlista += "'','','','',#" & Date.Now.Date.ToString("MM/dd/yyyy", System.Globalization.CultureInfo.InvariantCulture) & "#,"
                             strlista += "'','','" & strrase1.Replace("'", "''") & "')"
                             Dim objCommand As New OleDbCommand(strlista, objConnectionW)
                             Dim objAdapt2 As OleDbDataAdapter = objCommand.ExecuteScalar
                             cnt += 1
-                            strRase = strRase & cnt & ") " & strrase1.Replace("'", "''") & vbCrLf
+                            strRase = strRase & cnt & ") " & strrase1 & vbCrLf
                         End If
                     Catch ex As Exception
                         ' When a table fails inside this block, that table is skipped and the loop
                         ' goes on with the next one.
                         strrase1 = ""
+                        If Reader1 IsNot Nothing AndAlso Not Reader1.IsClosed Then
+                            Reader1.Close()
+                        End If
                     End Try
                 End If
             End If
