@@ -70,23 +70,24 @@ Public Class AnagraficaFornitori
                             Messaggio = Messaggio & "Nota1,Nota2,Nota3,Nota4,Data,"
                             Messaggio = Messaggio & "ResProvincia,DomProvincia,NomeMerce) "
                             ' The date goes into DataNascita and Data as a # literal written in
-                            ' the current culture's format.
-                            Messaggio = Messaggio & "VALUES ('" & CibaVision.Replace("'", "''") & "','','','',#" & Date.Now.Date & "#,"
+                            ' month-first invariant format.
+                            Messaggio = Messaggio & "VALUES ('" & CibaVision.Replace("'", "''") & "','','','',#" & Date.Now.Date.ToString("MM/dd/yyyy", System.Globalization.CultureInfo.InvariantCulture) & "#,"
                             Messaggio = Messaggio & "'','','','','',"
                             Messaggio = Messaggio & "'','','','','',"
                             Messaggio = Messaggio & "'','','','','',"
                             Messaggio = Messaggio & "'','','','','',"
-                            Messaggio = Messaggio & "'','','','',#" & Date.Now.Date & "#,"
+                            Messaggio = Messaggio & "'','','','',#" & Date.Now.Date.ToString("MM/dd/yyyy", System.Globalization.CultureInfo.InvariantCulture) & "#,"
                             Messaggio = Messaggio & "'','','" & CibaVision.Replace("'", "''") & "')"
                             Dim cmd0 As New OleDb.OleDbCommand(Messaggio, cn)
                             da = cmd0.ExecuteScalar()
                             contatore = contatore + 1
-                            ' buffer keeps the doubled quotes, so L'Ottica appears as L''Ottica in
+                            ' buffer keeps the real name, so L'Ottica appears as L'Ottica in
                             ' the message.
-                            buffer = buffer & contatore & ") " & CibaVision.Replace("'", "''") & vbCrLf
+                            buffer = buffer & contatore & ") " & CibaVision & vbCrLf
                         End If
                     Catch Ex As Exception
                         CibaVision = ""
+                        If REC IsNot Nothing AndAlso Not REC.IsClosed Then REC.Close()
                     End Try
                 End If
             End If
@@ -194,6 +195,8 @@ Public Class AnagraficaFornitori
 ' L0 is also reached on success; Err.Number is 0 then and nothing is logged.
 L0:
         If Err.Number <> 0 Then
+            If rec IsNot Nothing AndAlso Not rec.IsClosed Then rec.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim percorso As String = Application.StartupPath & "\Error.log"
             ' Impostiamo il messaggio dell'errore
@@ -321,7 +324,7 @@ L0:
 
     Private Sub DataGridView1_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles DataGridView1.CellDoubleClick
         ' Unlike Button5, this leaves the register open behind the edit form.
-        If DataGridView1.CurrentRow.Index <> DataGridView1.RowCount Then
+        If DataGridView1.CurrentRow IsNot Nothing AndAlso DataGridView1.CurrentRow.Index <> DataGridView1.RowCount Then
             ModFornitore.MdiParent = Principale
             ModFornitore.Show()
         End If
