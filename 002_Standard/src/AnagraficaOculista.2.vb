@@ -64,10 +64,11 @@ Partial Public Class AnagraficaOculista
         If RadioButton4.Checked Then pezzo1colonna = "CodiceFiscale"
         If RadioButton10.Checked Then
             pezzo1colonna = "Cognome"
-            ricNote = " AND Nota1 LIKE '%" & pezzo1txt & "%' "
+            pezzo1txt = pezzo1txt.Replace("'", "''")
+            ricNote = " AND (Nota1 LIKE '%" & pezzo1txt & "%' "
             ricNote &= " OR Nota2 LIKE '%" & pezzo1txt & "%' "
             ricNote &= " OR Nota3 LIKE '%" & pezzo1txt & "%' "
-            ricNote &= " OR Nota4 LIKE '%" & pezzo1txt & "%' "
+            ricNote &= " OR Nota4 LIKE '%" & pezzo1txt & "%') "
             pezzo1txt = ""
         End If
         pezzo1txt = pezzo1txt.Replace("'", "''")
@@ -75,8 +76,9 @@ Partial Public Class AnagraficaOculista
         '-------------APPLICO CONTROLLO:---------
         controllo1 = "SELECT Count(*)" _
                   & " FROM Anagrafica" _
-                  & " WHERE " & ff & pezzo1colonna & " LIKE '%" & pezzo1txt & "%'" & ric1 & " "
+                  & " WHERE " & ff & pezzo1colonna & " LIKE '%" & pezzo1txt & "%'" & ric1 & ricNote & " "
 
+        Try
         comando1 = New OleDbCommand(controllo1, objConnection)
         reader1 = comando1.ExecuteReader()
         reader1.Read()
@@ -91,10 +93,11 @@ Partial Public Class AnagraficaOculista
             Dim reader4 As OleDbDataReader
 
             controllo4 = "SELECT * FROM Anagrafica" _
-                      & " WHERE " & ff & pezzo1colonna & " LIKE '%" & pezzo1txt & "%'" & ric1 & " ORDER BY " & pezzo1colonna & ""
+                      & " WHERE " & ff & pezzo1colonna & " LIKE '%" & pezzo1txt & "%'" & ric1 & ricNote & " ORDER BY " & pezzo1colonna & ""
 
             comando4 = New OleDbCommand(controllo4, objConnection)
             reader4 = comando4.ExecuteReader()
+            Try
             For i = 0 To totale - 1
                 reader4.Read()
                 dd = reader4.Item(5)
@@ -108,7 +111,7 @@ Partial Public Class AnagraficaOculista
                     mese1 = dd.Day
                 End If
 
-                If this_month.Month = giorno1 And this_month.Day = mese1 Then
+                If this_month.Month = dd.Month And this_month.Day = dd.Day Then
 
 
                     DataGridView1.Rows.Add(1)
@@ -127,12 +130,14 @@ Partial Public Class AnagraficaOculista
                 End If
 
             Next
+            Finally
             reader4.Close()
+            End Try
         End If
 
-        If totale > 1 Then
+        If DataGridView1.RowCount > 1 Then
             Label3.Text = DataGridView1.RowCount & " elementi trovati"
-        ElseIf totale = 1 Then
+        ElseIf DataGridView1.RowCount = 1 Then
             Label3.Text = DataGridView1.RowCount & " elemento trovato"
         Else
             Label3.Text = "Nessun elemento trovato"
@@ -140,10 +145,13 @@ Partial Public Class AnagraficaOculista
             Button3.Enabled = False
         End If
 
+        Finally
+        If reader1 IsNot Nothing Then reader1.Close()
         '----CHIUDO CONNESSIONE-----
         If objConnection.State = ConnectionState.Open Then
             objConnection.Close()
         End If
+        End Try
         '-------------------------------
 
     End Sub
@@ -237,7 +245,9 @@ Partial Public Class AnagraficaOculista
         If System.IO.File.Exists(path) Then
             ' Create an Image object.
 
-            e.Graphics.DrawImage(Image.FromFile(path), 60, 20, 200, 100)
+            Dim logo As Image = Image.FromFile(path)
+            e.Graphics.DrawImage(logo, 60, 20, 200, 100)
+            If logo IsNot Nothing Then logo.Dispose()
 
             riga = reader.Item(1).ToString
             e.Graphics.DrawString(riga, ff, Brushes.Black, 270, 20)
@@ -296,6 +306,9 @@ Partial Public Class AnagraficaOculista
         If objConnection.State = ConnectionState.Open Then
             objConnection.Close()
         End If
+        font.Dispose()
+        ff.Dispose()
+        fbig.Dispose()
     End Sub
 
     Private Sub AnagraficaClienti_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
