@@ -83,7 +83,7 @@ Partial Public Class AnagraficaOculista
         If RadioButton20.Checked = True Then
             If TextBox1.Text = "*Mostra Tutti*" Then
                 CampoOutRic = "ID"
-                TestoRicerca = " "
+                TestoRicerca = ""
             Else
                 If IsNumeric(TextBox1.Text) = False Then
                     TextBox1.Text = 0
@@ -183,6 +183,12 @@ PROC_ERR:
             Dim StrPath As String = Application.StartupPath & "\Error.log"
             ' Each error appends one line to Error.log in the program folder.
             System.IO.File.AppendAllText(StrPath, DateTime.Now.Day.ToString() & "/" & DateTime.Now.Month.ToString() & "/" & DateTime.Now.Year.ToString() & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString() & " - Descrizione Tecnica: " & Err.Description & vbNewLine)
+            If objDR IsNot Nothing AndAlso Not objDR.IsClosed Then
+                objDR.Close()
+            End If
+            If Me.objConnection.State = ConnectionState.Open Then
+                Me.objConnection.Close()
+            End If
         Else
         End If
 
@@ -251,6 +257,7 @@ PROC_ERR:
                 objDRDett.Close()
                 objDRFatt.Close()
                 If N > 0 Then
+                    objDR.Close()
                     Return (True)
                 End If
             End If
@@ -293,8 +300,8 @@ PROC_ERR:
 
         If RadioButtonRicAE.Checked = True AndAlso VoceInElenco(ComboBoxRicAE) AndAlso VoceInElenco(ComboBoxRicAE_Occhio) Then
             If ComboBoxRicAE.Text = "Pachimetria" Then
-                ' For Pachimetria the pattern is written without quotes.
-                Apici = ""
+                ' For Pachimetria the pattern is quoted like the other items.
+                Apici = "'"
             End If
             If ComboBoxRicAE_Occhio.Text = "OO" Then
                 SQLString = "SELECT Count(*) FROM OC_" & ComboBoxRicAE.Text & " WHERE IDCliente=" & IDCli & " AND (Valore_OD LIKE " & Apici & "%" & TestoRic & "%" & Apici & " OR Valore_OS LIKE " & Apici & "%" & TestoRic & "%" & Apici & ")"
