@@ -59,6 +59,7 @@ Partial Public Class AnagraficaOculista
                     ' birth year. If they are not digits, the conversion raises an error, the
                     ' handler takes over, and the remaining rows are not read.
                     AnnoInt = CStr(CodiceFiscale.Chars(6) & CodiceFiscale.Chars(7))
+                    If AnnoInt < Int(NumericUpDown1.Value.ToString.Substring(2, 2)) Then AnnoInt = AnnoInt + 100
                     ' AnnoInt is compared with the last two digits of the lower year and with the
                     ' century-adjusted upper bound worked out above.
                     If (AnnoInt >= Int(NumericUpDown1.Value.ToString.Substring(2, 2)) And AnnoInt <= (VoceSelDiffEta * 100 + Int(NumericUpDown2.Value.ToString.Substring(2, 2)))) Then
@@ -92,6 +93,8 @@ Partial Public Class AnagraficaOculista
 ' This label is also reached on the normal path, where Err.Number is 0 and nothing is reported.
 Erroreloaddati:
         If Err.Number <> 0 Then
+            If objDataReader IsNot Nothing AndAlso Not objDataReader.IsClosed Then objDataReader.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & (Str$(Err.Number)) & _
                " in Form " & Me.Name.ToString + ControlChars.NewLine + "Contattare il Fornitore del Software per segnalare l'errore.")
             ' Each error is appended to Error.log in the startup folder, so the file keeps growing
@@ -174,7 +177,7 @@ Erroreloaddati:
                     ' the other components empty.
                     ElencoVCF = ElencoVCF & "N:" & Nome & ";;;;" & ControlChars.CrLf
                     ElencoVCF = ElencoVCF & "FN:" & Nome & "" & ControlChars.CrLf
-                    ElencoVCF = ElencoVCF & "TEL;CELLULARE:" & Telefono & "" & ControlChars.CrLf
+                    ElencoVCF = ElencoVCF & "TEL;CELL:" & Telefono & "" & ControlChars.CrLf
                     ElencoVCF = ElencoVCF & "END:VCARD" & ControlChars.CrLf
 
                     Flag = 1
@@ -185,8 +188,8 @@ Erroreloaddati:
             If Flag = 1 Then
                 If FolderBrowserDialog1.ShowDialog() = DialogResult.OK Then
                     Dim pExportedFile As String = FolderBrowserDialog1.SelectedPath
-                    ' AppendAllText adds to an existing Rubrica.vcf instead of replacing it.
-                    IO.File.AppendAllText(pExportedFile & "\Rubrica.vcf", ElencoVCF)
+                    ' WriteAllText replaces an existing Rubrica.vcf instead of adding to it.
+                    IO.File.WriteAllText(pExportedFile & "\Rubrica.vcf", ElencoVCF)
                     MsgBox("File creato.", MsgBoxStyle.Information)
                 End If
             Else
