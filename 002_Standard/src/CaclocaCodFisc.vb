@@ -16,8 +16,9 @@ Public Class CaclocaCodFisc
 
         Try
             ' Fills txtCodCatastale from the selected municipality. Its errors are logged inside
-            ' it and never reach the Catch below, so a failed lookup just leaves the code empty or
-            ' stale.
+            ' it and never reach the Catch below; the code is cleared first, so a failed lookup
+            ' leaves it empty.
+            txtCodCatastale.Text = ""
             assegnacodice()
             ' Costruisce la stringa con data di nascita
             txtDataNascita.Text = ComboBox1.Text & "-" & ComboBox2.Text & "-" & ComboBox3.Text
@@ -205,10 +206,8 @@ L0:
         oDataReader = comando.ExecuteReader()
 
         Dim l2 As Integer = 1
-        ' Exactly 10284 rows are read. With fewer rows in Comuni, reading past the end throws and
-        ' the error is logged with the list partly filled.
-        Do While l2 <= 10284
-            oDataReader.Read()
+        ' Every row in Comuni is read.
+        Do While oDataReader.Read()
             ComboBox4.Items.Add(oDataReader(0))
             l2 = l2 + 1
         Loop
@@ -260,6 +259,8 @@ L0:
 
 L0:
         If Err.Number <> 0 Then
+            If oDataReader IsNot Nothing AndAlso Not oDataReader.IsClosed Then oDataReader.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim filetxt As String = Application.StartupPath & "\Error.log"
             Dim li(17) As String
