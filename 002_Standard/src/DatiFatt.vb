@@ -61,12 +61,12 @@ Public Class DatiFatt
         TextBox3.Text = sqlReader(3).ToString
         TextBox4.Text = sqlReader(4).ToString
         ' When Comune (column 13) is empty, the row is in the older layout where Citta holds city
-        ' and province together. For "Parma (PR)", "(" is at index 6, so TextBox5 gets "Parma "
-        ' with a trailing space and TextBox12 gets "(PR)" with the parentheses kept.
+        ' and province together. For "Parma (PR)", TextBox5 gets "Parma" and TextBox12 gets "PR",
+        ' trimmed and without the parentheses.
         If sqlReader(13).ToString = "" Then
             If sqlReader(5).ToString.Contains("(") And sqlReader(5).ToString.Contains(")") Then
-                TextBox5.Text = sqlReader(5).ToString.Substring(0, sqlReader(5).ToString.IndexOf("("))
-                TextBox12.Text = sqlReader(5).ToString.Substring(sqlReader(5).ToString.IndexOf("("), sqlReader(5).ToString.Length - sqlReader(5).ToString.IndexOf("("))
+                TextBox5.Text = sqlReader(5).ToString.Substring(0, sqlReader(5).ToString.IndexOf("(")).Trim
+                TextBox12.Text = sqlReader(5).ToString.Substring(sqlReader(5).ToString.IndexOf("("), sqlReader(5).ToString.Length - sqlReader(5).ToString.IndexOf("(")).Replace("(", "").Replace(")", "").Trim
             Else
                 TextBox5.Text = sqlReader(5).ToString
                 TextBox12.Text = sqlReader(12).ToString
@@ -86,10 +86,14 @@ Public Class DatiFatt
 
         ' The logo is loaded only if the stored file still exists. Otherwise LOGO stays unset, and
         ' the next save writes an empty Logo to all four tables.
-        If sqlReader(10) <> "" Then
+        If sqlReader(10).ToString <> "" Then
             If System.IO.File.Exists(sqlReader(10)) Then
-                ' Image.FromFile keeps the file open until the image is disposed.
-                PictureBox1.Image = Image.FromFile(sqlReader(10))
+                ' Image.FromFile keeps the file open until the image is disposed, so a copy is
+                ' shown and the loaded image is disposed at once.
+                If PictureBox1.Image IsNot Nothing Then PictureBox1.Image.Dispose()
+                Dim imgFile As Image = Image.FromFile(sqlReader(10))
+                PictureBox1.Image = New Bitmap(imgFile)
+                imgFile.Dispose()
                 LOGO = sqlReader(10)
             End If
         End If
@@ -117,6 +121,8 @@ Public Class DatiFatt
 
         Exit Sub
 errHandler:
+        If sqlReader IsNot Nothing AndAlso Not sqlReader.IsClosed Then sqlReader.Close()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
         MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & _
                         vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
 
