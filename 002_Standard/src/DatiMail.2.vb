@@ -8,7 +8,11 @@ Public Class DatiMail
     ''' </summary>
     Dim objConnection As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" + Principale.TextBox5.Text + ";Persist Security Info=False")
     Private Sub DatiMail_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        riempi()
+        Try
+            riempi()
+        Catch ex As OleDbException
+            MsgBox(ex.Message)
+        End Try
     End Sub
 
     ''' <summary>
@@ -23,8 +27,9 @@ Public Class DatiMail
         End If
         Dim objCommand As OleDbCommand
         Dim GetStr As String
-        Dim r, r2 As OleDbDataReader
+        Dim r, r2, r3, r4 As OleDbDataReader
         Dim num, num2 As Integer
+        Try
         GetStr = "SELECT count(*) FROM DatiMail"
         objCommand = New OleDbCommand(GetStr, objConnection)
         r = objCommand.ExecuteReader()
@@ -35,7 +40,6 @@ Public Class DatiMail
         If num > 0 Then
             GetStr = "SELECT * FROM DatiMail"
             objCommand = New OleDbCommand(GetStr, objConnection)
-            Dim r3 As OleDbDataReader
             r3 = objCommand.ExecuteReader()
             ' Only the first row returned is shown.
             r3.Read()
@@ -54,7 +58,6 @@ Public Class DatiMail
         If num2 > 0 Then
             GetStr = "SELECT * FROM SMTP"
             objCommand = New OleDbCommand(GetStr, objConnection)
-            Dim r4 As OleDbDataReader
             r4 = objCommand.ExecuteReader()
             r4.Read()
             TextBox3.Text = r4(1).ToString
@@ -62,9 +65,15 @@ Public Class DatiMail
         Else
             TextBox3.Text = "out.alice.it"
         End If
+        Finally
+        If r IsNot Nothing Then r.Close()
+        If r2 IsNot Nothing Then r2.Close()
+        If r3 IsNot Nothing Then r3.Close()
+        If r4 IsNot Nothing Then r4.Close()
         If objConnection.State = ConnectionState.Open Then
             objConnection.Close()
         End If
+        End Try
     End Sub
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         salvadatimail()
@@ -83,6 +92,7 @@ Public Class DatiMail
         Dim r, r2 As OleDbDataReader
         Dim num As Object
         Dim num2 As Object
+        Try
         GetStr = "SELECT count(*) FROM SMTP"
         objCommand = New OleDbCommand(GetStr, objConnection)
         r = objCommand.ExecuteReader()
@@ -143,9 +153,13 @@ Public Class DatiMail
         objCommand.Parameters.AddWithValue("@Testo", "Modificati i dati Mail: " + TextBox1.Text + " " + TextBox2.Text + " " + TextBox3.Text)
         objCommand.Parameters.AddWithValue("@Utente", utente)
         objDataAdapter = objCommand.ExecuteScalar
+        Finally
+        If r IsNot Nothing Then r.Close()
+        If r2 IsNot Nothing Then r2.Close()
         If objConnection.State = ConnectionState.Open Then
             objConnection.Close()
         End If
+        End Try
         MsgBox("I dati E-Mail sono stati salvati.")
         aggiornaScriviMail()
         Me.Close()
