@@ -55,6 +55,8 @@ Partial Public Class DelDDT
 ' Any failure shows a message and appends one line with the date, time, error number and
 ' description to Error.log in the program folder.
 ErrorHandler:
+        If objReader IsNot Nothing AndAlso Not objReader.IsClosed Then objReader.Close()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
         If Err.Number <> 0 Then
             Dim errore As String
             errore = "Unexpected error" + Err.Number.ToString + " in Form " + Me.Name.ToString + vbCrLf + "Contattare il Fornitore del Software per segnalare l'errore."
@@ -113,6 +115,8 @@ ErrorHandler:
         Exit Sub
 
 ErrorHandler:
+        If objReader IsNot Nothing AndAlso Not objReader.IsClosed Then objReader.Close()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
         If Err.Number <> 0 Then
             Dim errore As String
             errore = "Unexpected error" + Err.Number.ToString + " in Form " + Me.Name.ToString + vbCrLf + "Contattare il Fornitore del Software per segnalare l'errore."
