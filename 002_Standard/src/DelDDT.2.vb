@@ -119,6 +119,18 @@ errorelog:
         Else
 
         End If
+        If objDataReader IsNot Nothing AndAlso Not objDataReader.IsClosed Then
+            objDataReader.Close()
+        End If
+        If objDataReader1 IsNot Nothing AndAlso Not objDataReader1.IsClosed Then
+            objDataReader1.Close()
+        End If
+        If objDataReader2 IsNot Nothing AndAlso Not objDataReader2.IsClosed Then
+            objDataReader2.Close()
+        End If
+        If objConnection.State = ConnectionState.Open Then
+            objConnection.Close()
+        End If
     End Sub
 
     Private Sub Button7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button7.Click
