@@ -50,7 +50,9 @@ Partial Public Class DelDDT
         ' When the logo file exists, the shop details are printed small beneath it. Otherwise they
         ' are printed larger in the space the logo would take.
         If File.Exists(sLogo) Then
-            e.Graphics.DrawImage(Image.FromFile(sLogo), 40, 10, 200, 100)
+            Dim imgLogo As Image = Image.FromFile(sLogo)
+            e.Graphics.DrawImage(imgLogo, 40, 10, 200, 100)
+            imgLogo.Dispose()
             e.Graphics.DrawString(reader.Item(1).ToString(), ArlCP, Brushes.Black, 40, 111)
             e.Graphics.DrawString(reader.Item(2).ToString() & "   N° " & reader.Item(3).ToString(), ArlCP, Brushes.Black, 40, 121)
             e.Graphics.DrawString("CAP " & reader.Item(4).ToString() & " - " & reader.Item(5).ToString() & " - " & reader.Item(6).ToString(), ArlCP, Brushes.Black, 40, 131)
@@ -92,7 +94,7 @@ Partial Public Class DelDDT
         ' Every page but the last prints 20 rows, continuing from where the previous page stopped.
         ' The last page runs up to NumeroRighe. With 45 rows on 3 pages: rows 0-19, then 20-39,
         ' then 40-44.
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             STARTC = ENDC
             ENDC = NumeroRighe
         Else
@@ -136,7 +138,7 @@ Partial Public Class DelDDT
             End If
         Next
 
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             Dim TEsenti As Double = 0
             Dim T4 As Double = 0
             Dim T10 As Double = 0
@@ -297,7 +299,7 @@ Partial Public Class DelDDT
 
             'totale documento
             Dim TDoc As Double = (mob - tIva) + CDbl(TextBox15.Text * 1) + CDbl(TextBox16.Text * 1) + CDbl(TextBox17.Text * 1)
-            SDoc = TDoc.ToString.Substring(0, SDoc.ToString.IndexOf(",") + 2)
+            SDoc = TDoc.ToString.Substring(0, TDoc.ToString.IndexOf(",") + 2)
             If UBound(Split(TDoc, ",")) = 1 Then
                 N2Dec = 20
                 Quanti = ""
@@ -387,6 +389,7 @@ L0:
             Path = String.Concat(Application.StartupPath, "\Error.log")
             File.AppendAllText(Path, Date.Now.Day.ToString() & "/" & Date.Now.Month.ToString() & "/" & Date.Now.Year.ToString() & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
         End If
+        Arl.Dispose() : Arl10.Dispose() : Arl11.Dispose() : Arl10B.Dispose() : Arl16B.Dispose() : ArlCP.Dispose()
     End Sub
 
     Private Sub ComboBox3_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles ComboBox3.KeyPress
