@@ -85,6 +85,8 @@ Partial Public Class DelDDT
         End If
 
 errhand:
+        If objDatareader IsNot Nothing AndAlso Not objDatareader.IsClosed Then objDatareader.Close()
+        If objConnection IsNot Nothing AndAlso objConnection.State = ConnectionState.Open Then objConnection.Close()
 
 
 #If DEBUG Then
@@ -141,6 +143,8 @@ errhand:
         End If
 
 errhand:
+        If objDatareader IsNot Nothing AndAlso Not objDatareader.IsClosed Then objDatareader.Close()
+        If objConnection IsNot Nothing AndAlso objConnection.State = ConnectionState.Open Then objConnection.Close()
 
 #If DEBUG Then
 #Else
