@@ -89,7 +89,7 @@ errore:
                 Dim Aliquota As Integer
                 ' The rate text picks the row of DataGridView2: 0 for Esente, then 1, 2 and 3 for
                 ' 4, 10 and 20. Any other text leaves row 0.
-                Select Case DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value.ToString
+                Select Case DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(6).Value.ToString
                     Case "Esente"
                         RigaR = 0
                         Aliquota = 0
@@ -104,13 +104,13 @@ errore:
                         Aliquota = 20
                 End Select
                 ' Totals are reduced before RemoveAt because the amounts are read from the current
-                ' row. Cell 4 comes off summary column 0, cell 6 off column 2 and cell 7 off
-                ' column 3, and cells 6 and 7 also come off the grand totals in DataGridView3.
-                DataGridView2.Rows(RigaR).Cells(0).Value = DataGridView2.Rows(RigaR).Cells(0).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(4).Value
-                DataGridView2.Rows(RigaR).Cells(2).Value = DataGridView2.Rows(RigaR).Cells(2).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(6).Value
-                DataGridView2.Rows(RigaR).Cells(3).Value = DataGridView2.Rows(RigaR).Cells(3).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value
-                DataGridView3.Rows(0).Cells(0).Value = DataGridView3.Rows(0).Cells(0).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(6).Value
-                DataGridView3.Rows(0).Cells(1).Value = DataGridView3.Rows(0).Cells(1).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value
+                ' row. Cell 5 comes off summary column 0, cell 7 off column 2 and cell 8 off
+                ' column 3, and cells 7 and 8 also come off the grand totals in DataGridView3.
+                DataGridView2.Rows(RigaR).Cells(0).Value = DataGridView2.Rows(RigaR).Cells(0).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value
+                DataGridView2.Rows(RigaR).Cells(2).Value = DataGridView2.Rows(RigaR).Cells(2).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value
+                DataGridView2.Rows(RigaR).Cells(3).Value = DataGridView2.Rows(RigaR).Cells(3).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(8).Value
+                DataGridView3.Rows(0).Cells(0).Value = DataGridView3.Rows(0).Cells(0).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value
+                DataGridView3.Rows(0).Cells(1).Value = DataGridView3.Rows(0).Cells(1).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(8).Value
                 DataGridView1.Rows.RemoveAt(DataGridView1.CurrentRow.Index)
                 ' Once the last row is gone, every total is reset to "0,00", so leftover
                 ' remainders are discarded.
