@@ -249,13 +249,13 @@ Partial Public Class DelDDT
             Dim dateString055 As String = myReader55.Item(0).ToString
 
             Dim tDate55 As Date
-            ' A date that cannot be parsed falls back to today. The fallback is built as
-            ' day/month/year text and converted back to a Date under the current culture.
+            ' A date that cannot be parsed falls back to today. The fallback is today's Date
+            ' value, used directly without any text conversion.
             If DateTime.TryParse(dateString055, tDate55) Then
                 tDate55 = CDate(dateString055)
             Else
                 Dim datatoday = Today
-                tDate55 = (datatoday.Day & "/" & datatoday.Month & "/" & datatoday.Year)
+                tDate55 = datatoday
             End If
             DateTimePicker1.Value = tDate55
             myReader55.Close()
@@ -269,6 +269,7 @@ ErrorHandler:
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             System.IO.File.AppendAllText(Application.StartupPath & "\Error.log", DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
         End If
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
     End Sub
 
     Private Sub riempirighefattura()
@@ -339,7 +340,7 @@ ErrorHandler:
                 ' fractional rate, for example (30 - 6) + 24 * 0.1 = 26.4.
                 Subtotale = CDbl(((myReader2.Item(4) * myReader2.Item(5)) - myReader2.Item(7)) + (((myReader2.Item(4) * myReader2.Item(5)) - myReader2.Item(7)) * (myReader2.Item(6))))
 
-                If Int(DataGridView1.Rows(VALORE1).Cells(7).Value) <> 0 Then
+                If CDbl(DataGridView1.Rows(VALORE1).Cells(7).Value) <> 0 Then
                     Dim PrezzoUnitarioNettoSconto As Double
                     Dim Imponibile As Double
                     Dim IVA As Double
@@ -375,7 +376,7 @@ ErrorHandler:
                     DataGridView1.Rows(VALORE1).Cells(8).Value = ImportoFinale
 
                 Else
-                    Dim PercIVA1 As Integer
+                    Dim PercIVA1 As Integer = 0
                     Select Case DataGridView1.Rows(VALORE1).Cells(6).Value.ToString
                         Case "Esente"
                             PercIVA1 = 0
@@ -388,8 +389,8 @@ ErrorHandler:
                     End Select
                     ' The rate is applied to one unit, the discount is taken off that unit, the
                     ' result is rounded, and only then is it multiplied by the quantity. Price 10,
-                    ' rate 10 and quantity 3 give 11 * 3 = 33. Int drops the fraction, so a
-                    ' discount such as 0.5 also lands in this branch and is taken off each unit.
+                    ' rate 10 and quantity 3 give 11 * 3 = 33. Only a line with a zero discount
+                    ' lands in this branch.
                     DataGridView1.Rows(VALORE1).Cells(8).Value = Math.Round((DataGridView1.Rows(VALORE1).Cells(4).Value + (DataGridView1.Rows(VALORE1).Cells(4).Value * (PercIVA1 / 100))) - DataGridView1.Rows(VALORE1).Cells(7).Value, 2, MidpointRounding.AwayFromZero) * DataGridView1.Rows(VALORE1).Cells(1).Value
                 End If
 
