@@ -65,6 +65,9 @@ Partial Public Class DelDDT
 ' Also reached on success, where Err.Number is 0 and nothing is shown or logged.
 lbl_err:
         If Err.Number <> 0 Then
+            If objDataReaderidprev IsNot Nothing AndAlso Not objDataReaderidprev.IsClosed Then objDataReaderidprev.Close()
+            If objDataReader IsNot Nothing AndAlso Not objDataReader.IsClosed Then objDataReader.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbNewLine & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim percorsolog As String = Application.StartupPath & "\Error.log"
             ' Hour and minute are not zero-padded, so 9:05 is written as 9:5.
