@@ -273,7 +273,8 @@ End If
         Dim NRecClienti As Integer
         Dim sql As String
         Dim cmd As OleDbCommand
-        Dim objDataReader As OleDbDataReader
+        Dim objDataReader As OleDbDataReader = Nothing
+        Dim objDataReader1 As OleDbDataReader = Nothing
 
         ComboBox8.Items.Clear()
         If objConnection.State = ConnectionState.Closed Then
@@ -295,7 +296,7 @@ End If
             ' The sort order sets both the order of the picker and the order of CLIENTE.
             sql = "SELECT ID,RagioneSociale,Cognome,Nome FROM Fornitori ORDER BY RagioneSociale, Cognome, Nome"
             Dim cmd1 As System.Data.OleDb.OleDbCommand = New System.Data.OleDb.OleDbCommand(sql, objConnection)
-            Dim objDataReader1 As System.Data.OleDb.OleDbDataReader = cmd1.ExecuteReader()
+            objDataReader1 = cmd1.ExecuteReader()
 
             ' The loop runs as many times as the earlier count said. The count and this query must
             ' see the same rows.
@@ -333,6 +334,15 @@ If Err.Number <> 0 Then
         Else
             ' Nessun Errore
 End If
+        If objDataReader1 IsNot Nothing AndAlso Not objDataReader1.IsClosed Then
+            objDataReader1.Close()
+        End If
+        If objDataReader IsNot Nothing AndAlso Not objDataReader.IsClosed Then
+            objDataReader.Close()
+        End If
+        If objConnection IsNot Nothing AndAlso objConnection.State = ConnectionState.Open Then
+            objConnection.Close()
+        End If
 
     End Sub
 End Class
