@@ -68,10 +68,11 @@ Partial Public Class DelFattura
         TextBox22.Text = Dati(31).ToString
         Dati.Close()
 
-        Comando4 = "SELECT ID FROM Fatture WHERE (Numero=? AND Anno=?)"
+        Comando4 = "SELECT ID FROM Fatture WHERE (Numero=? AND Anno=? AND Numerazione=?)"
         Comando2 = New OleDbCommand(Comando4, objConnection)
         Comando2.Parameters.AddWithValue("@Numero", CInt(ComboBox7.Text))
         Comando2.Parameters.AddWithValue("@Anno", CInt(ComboBox1.Text))
+        Comando2.Parameters.AddWithValue("@Numerazione", ComboBox10.Text)
         Dati2 = Comando2.ExecuteReader()
         ' Read is not checked, so a missing invoice or header row fails at the field access and
         ' goes to the handler.
@@ -115,8 +116,8 @@ Partial Public Class DelFattura
             End If
 
         End If
-        If objConnection.State = 1 Then objConnection.Close()
 Err_Gestione:
+        If objConnection.State = 1 Then objConnection.Close()
         ' Err.Number is 0 when the normal path falls through the label.
         If Err.Number <> 0 Then
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name & vbCrLf _
