@@ -55,7 +55,9 @@ Partial Public Class DelFattura
         ' With a logo on disk, the shop details go in a small font under it. Without one, they go
         ' in the larger bold font at the top of the page.
         If File.Exists(Logo) = True Then
-            e.Graphics.DrawImage(Image.FromFile(Logo), 40, 10, 200, 100)
+            Dim ImgLogo As Image = Image.FromFile(Logo)
+            e.Graphics.DrawImage(ImgLogo, 40, 10, 200, 100)
+            ImgLogo.Dispose()
             Testo = rsp15(1).ToString
             e.Graphics.DrawString(Testo, stampafont5, Brushes.Black, 40, 111)
             Testo = rsp15(2).ToString & "   N° " & rsp15(3).ToString
@@ -215,10 +217,10 @@ Partial Public Class DelFattura
                     RIGHEfatte += 1
                 Else
                     ' The line count must match the count used at the end of the job to compute
-                    ' NumPagine. Example: a 50-character description gives Int(50/36)+1 = 2 lines:
+                    ' NumPagine. Example: a 50-character description gives Int(50/35)+1 = 2 lines:
                     ' 35 characters, then 15. The price and quantity land on the second line
                     ' because i has already moved on.
-                    Righe = Int(DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length / 36) + 1
+                    Righe = Int(DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length / 35) + 1
                     Dim lenght As Integer = 0
                     For x As Integer = 0 To Righe - 1 Step 1
                         If DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length > ((x + 1) * 35) Then
@@ -308,7 +310,7 @@ Partial Public Class DelFattura
                     If UBound(Split(Tot1, ",")) = 1 Then
                         If strUni.LastIndexOf(",") = strUni.Length - 2 Then
                             pluslmarg = 10
-                            Testo = "0"
+                            If CStr(Tot1).LastIndexOf(",") = CStr(Tot1).Length - 2 Then Testo = "0" Else Testo = ""
                         ElseIf strUni.LastIndexOf(",") = strUni.Length - 1 Then
                             pluslmarg = 20
                             Testo = "00"
@@ -329,7 +331,7 @@ Partial Public Class DelFattura
                     If UBound(Split(Tot2, ",")) = 1 Then
                         If strUni2.LastIndexOf(",") = strUni2.Length - 2 Then
                             pluslmarg = 10
-                            Testo = "0"
+                            If CStr(Tot2).LastIndexOf(",") = CStr(Tot2).Length - 2 Then Testo = "0" Else Testo = ""
                         ElseIf strUni2.LastIndexOf(",") = strUni2.Length - 1 Then
                             pluslmarg = 20
                             Testo = "00"
@@ -351,7 +353,7 @@ Partial Public Class DelFattura
                     If UBound(Split(Iva2, ",")) = 1 Then
                         If stringaIva2.LastIndexOf(",") = stringaIva2.Length - 2 Then
                             pluslmarg = 10
-                            Testo = "0"
+                            If CStr(Iva2).LastIndexOf(",") = CStr(Iva2).Length - 2 Then Testo = "0" Else Testo = ""
                         ElseIf stringaIva2.LastIndexOf(",") = stringaIva2.Length - 1 Then
                             pluslmarg = 20
                             Testo = "00"
@@ -368,7 +370,7 @@ Partial Public Class DelFattura
                     If UBound(Split(Tot3, ",")) = 1 Then
                         If stringa1.LastIndexOf(",") = stringa1.Length - 2 Then
                             pluslmarg = 10
-                            Testo = "0"
+                            If CStr(Tot3).LastIndexOf(",") = CStr(Tot3).Length - 2 Then Testo = "0" Else Testo = ""
                         ElseIf stringa1.LastIndexOf(",") = stringa1.Length - 1 Then
                             pluslmarg = 20
                             Testo = "00"
@@ -387,7 +389,7 @@ Partial Public Class DelFattura
                     If UBound(Split(Iva3, ",")) = 1 Then
                         If stringaIva3.LastIndexOf(",") = stringaIva3.Length - 2 Then
                             pluslmarg = 10
-                            Testo = "0"
+                            If CStr(Iva3).LastIndexOf(",") = CStr(Iva3).Length - 2 Then Testo = "0" Else Testo = ""
                         ElseIf stringaIva3.LastIndexOf(",") = stringaIva3.Length - 1 Then
                             pluslmarg = 20
                             Testo = "00"
@@ -405,7 +407,7 @@ Partial Public Class DelFattura
                     If UBound(Split(stringa2, ",")) = 1 Then
                         If stringa2.LastIndexOf(",") = stringa2.Length - 2 Then
                             pluslmarg = 10
-                            Testo = "0"
+                            If CStr(Tot4).LastIndexOf(",") = CStr(Tot4).Length - 2 Then Testo = "0" Else Testo = ""
                         ElseIf stringa2.LastIndexOf(",") = stringa2.Length - 1 Then
                             pluslmarg = 20
                             Testo = "00"
@@ -424,7 +426,7 @@ Partial Public Class DelFattura
                     If UBound(Split(Iva4, ",")) = 1 Then
                         If stringaIva4.LastIndexOf(",") = stringaIva4.Length - 2 Then
                             pluslmarg = 10
-                            Testo = "0"
+                            If CStr(Iva4).LastIndexOf(",") = CStr(Iva4).Length - 2 Then Testo = "0" Else Testo = ""
                         ElseIf stringaIva4.LastIndexOf(",") = stringaIva4.Length - 1 Then
                             pluslmarg = 20
                             Testo = "00"
@@ -445,7 +447,7 @@ Partial Public Class DelFattura
             If UBound(Split(TotIva, ",")) = 1 Then
                 If UniIva.LastIndexOf(",") = UniIva.Length - 2 Then
                     pluslmarg = 10
-                    Testo = "0"
+                    If CStr(TotIva).LastIndexOf(",") = CStr(TotIva).Length - 2 Then Testo = "0" Else Testo = ""
                 ElseIf UniIva.LastIndexOf(",") = UniIva.Length - 1 Then
                     pluslmarg = 20
                     Testo = "00"
@@ -464,7 +466,7 @@ Partial Public Class DelFattura
             If UBound(Split(uni, ",")) = 1 Then
                 If StringaNC.LastIndexOf(",") = StringaNC.Length - 2 Then
                     pluslmarg = 10
-                    Testo = "0"
+                    If CStr(uni).LastIndexOf(",") = CStr(uni).Length - 2 Then Testo = "0" Else Testo = ""
                 ElseIf StringaNC.LastIndexOf(",") = StringaNC.Length - 1 Then
                     pluslmarg = 20
                     Testo = "00"
@@ -479,11 +481,11 @@ Partial Public Class DelFattura
             ' Multiplying each text box by 1 converts its text to a number using the current
             ' culture. Text that is not numeric raises an error and goes to the log handler.
             TOTFATT = (uni - TotIva) + (TextBox15.Text * 1) + (TextBox16.Text * 1) + (TextBox17.Text * 1)
-            StringaTF = TOTFATT.ToString.Substring(0, StringaTF.ToString.IndexOf(",") + 2)
+            StringaTF = TOTFATT.ToString.Substring(0, TOTFATT.ToString.IndexOf(",") + 2)
             If UBound(Split(TOTFATT, ",")) = 1 Then
                 If StringaTF.LastIndexOf(",") = StringaTF.Length - 2 Then
                     pluslmarg = 10
-                    Testo = "0"
+                    If CStr(TOTFATT).LastIndexOf(",") = CStr(TOTFATT).Length - 2 Then Testo = "0" Else Testo = ""
                 ElseIf StringaTF.LastIndexOf(",") = StringaTF.Length - 1 Then
                     pluslmarg = 20
                     Testo = "00"
@@ -501,7 +503,7 @@ Partial Public Class DelFattura
             If UBound(Split(uniIVAT, ",")) = 1 Then
                 If GranIva.LastIndexOf(",") = GranIva.Length - 2 Then
                     pluslmarg = 10
-                    Testo = "0"
+                    If CStr(uniIVAT).LastIndexOf(",") = CStr(uniIVAT).Length - 2 Then Testo = "0" Else Testo = ""
                 ElseIf GranIva.LastIndexOf(",") = GranIva.Length - 1 Then
                     pluslmarg = 20
                     Testo = "00"
@@ -581,7 +583,7 @@ Partial Public Class DelFattura
             NumPagParziale = 1
             NumeroRighe = 0
             For i As Integer = 0 To DataGridView1.Rows.Count - 1 Step 1
-                NumeroRighe = NumeroRighe + Int(DataGridView1.Rows(i).Cells(3).Value.ToString.Length / 36) + 1
+                NumeroRighe = NumeroRighe + Int(DataGridView1.Rows(i).Cells(3).Value.ToString.Length / 35) + 1
             Next
             ' The -0.01 stops an exact multiple from adding an empty page. Example: 20 lines at 10
             ' per page gives Int(1 + 1.99) = 2 pages; 21 lines gives Int(1 + 2.09) = 3.
@@ -597,9 +599,21 @@ Partial Public Class DelFattura
         If objConnection.State = ConnectionState.Open Then
             objConnection.Close()
         End If
+        stampafont.Dispose()
+        stampafont1.Dispose()
+        stampafont2.Dispose()
+        stampafont3.Dispose()
+        stampafont4.Dispose()
+        stampafont5.Dispose()
         Exit Sub
 UsciciD:
         If Err.Number <> 0 Then
+            stampafont.Dispose()
+            stampafont1.Dispose()
+            stampafont2.Dispose()
+            stampafont3.Dispose()
+            stampafont4.Dispose()
+            stampafont5.Dispose()
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbNewLine & "Contattare il Fornitore del Software per segnalare l'errore.")
             ' Creao scrivo il record di log. 
             Dim ErrPath As String = Application.StartupPath & "\Error.log"
