@@ -100,6 +100,8 @@ er:
             ' The True argument appends to Error.log in the startup folder, so earlier entries are
             ' kept.
             My.Computer.FileSystem.WriteAllText(Application.StartupPath & "\Error.log", Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Erl() & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf, True)
+            If reader IsNot Nothing Then reader.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
 
         Else
 
@@ -148,6 +150,8 @@ er:
 
             My.Computer.FileSystem.WriteAllText(Application.StartupPath & "\Error.log", Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Erl() & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf, True)
 
+            If reader IsNot Nothing Then reader.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
         Else
 
         End If
@@ -294,7 +298,8 @@ er:
         Dim totale As Double
         ammontare = CDbl(TextBox14.Text)
         qta = CDbl(TextBox12.Text)
-        If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And ammontare <= qta Then
+        totale = TextBox12.Text * 1 * TextBox10.Text
+        If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And ammontare <= totale Then
             Button5.Enabled = True
         Else
             Button5.Enabled = False
@@ -308,7 +313,8 @@ er:
 
         ammontare = CDbl(TextBox14.Text)
         qta = CDbl(TextBox12.Text)
-        If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And ammontare <= qta Then
+        totale = TextBox12.Text * 1 * TextBox10.Text
+        If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And ammontare <= totale Then
             Button5.Enabled = True
         Else
             Button5.Enabled = False
@@ -340,8 +346,9 @@ er:
 
         ' inserisciriga runs before aggiornatotali because the totals read the row it adds.
         ' Button6 is decided before the line is added, from Button3 and the payment method alone.
+        Dim righe As Integer = DataGridView1.Rows.Count
         inserisciriga()
-        aggiornatotali()
+        If DataGridView1.Rows.Count > righe Then aggiornatotali()
     End Sub
     Private Sub aggiornatotali()
         Dim tassa As Integer
@@ -376,6 +383,7 @@ er:
     End Sub
     Private Sub inserisciriga()
         On Error GoTo er
+        Dim righe As Integer = DataGridView1.Rows.Count
         DataGridView1.Rows.Add()
         Dim simbolo As Integer
         Dim arrp() As String
@@ -433,6 +441,7 @@ er:
 
             My.Computer.FileSystem.WriteAllText(Application.StartupPath & "\Error.log", Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Erl() & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf, True)
 
+            If DataGridView1.Rows.Count > righe Then DataGridView1.Rows.RemoveAt(DataGridView1.Rows.Count - 1)
         Else
 
         End If
