@@ -30,7 +30,7 @@ Partial Public Class DelFattura
 
                 ' Column 5 is matched as text against each rate, so a rate of 4 matches only the
                 ' text "4", not "4,00".
-                Select Case DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value.ToString
+                Select Case DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(6).Value.ToString
                     Case CStr(FIVA1)
                         x = 0
                         aliq = FIVA1
@@ -45,15 +45,15 @@ Partial Public Class DelFattura
                         aliq = FIVA4
                 End Select
 
-                ' Column 4 goes to VAT column 0, column 6 to column 2 and column 7 to column 3.
-                ' Columns 6 and 7 are also taken from the grand totals in DataGridView3.
-                DataGridView2.Rows(x).Cells(0).Value -= DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(4).Value
-                DataGridView2.Rows(x).Cells(2).Value -= DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(6).Value
-                DataGridView2.Rows(x).Cells(3).Value -= DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value
+                ' Column 5 goes to VAT column 0, column 7 to column 2 and column 8 to column 3.
+                ' Columns 7 and 8 are also taken from the grand totals in DataGridView3.
+                DataGridView2.Rows(x).Cells(0).Value -= DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value
+                DataGridView2.Rows(x).Cells(2).Value -= DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value
+                DataGridView2.Rows(x).Cells(3).Value -= DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(8).Value
 
                 ' dataGRIDVIEW DEI TOTALI 19/02/2013
-                DataGridView3.Rows(0).Cells(0).Value -= DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(6).Value
-                DataGridView3.Rows(0).Cells(1).Value -= DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value
+                DataGridView3.Rows(0).Cells(0).Value -= DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value
+                DataGridView3.Rows(0).Cells(1).Value -= DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(8).Value
 
 
                 ' The subtractions must come before this removal, because CurrentRow moves to
@@ -273,6 +273,9 @@ ErrorHandler:  ' Error-handling routine.
 
 ErrorHandler:  ' Error-handling routine.
 
+        If objDataReader IsNot Nothing AndAlso Not objDataReader.IsClosed Then objDataReader.Close()
+        If objConnection IsNot Nothing AndAlso objConnection.State = ConnectionState.Open Then objConnection.Close()
+
         MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
         Dim path As String = System.Windows.Forms.Application.StartupPath & "\Error.log"
         Dim errore(17) As String
@@ -487,7 +490,7 @@ ErrorHandler:  ' Error-handling routine.
     End Sub
 
     Private Sub TextBox15_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBox15.MouseClick
-        If TextBox12.Text = "0,00" Then TextBox12.Text = ""
+        If TextBox15.Text = "0,00" Then TextBox15.Text = ""
     End Sub
 
     Private Sub TextBox16_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox16.KeyPress
@@ -495,7 +498,7 @@ ErrorHandler:  ' Error-handling routine.
     End Sub
 
     Private Sub TextBox16_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBox16.MouseClick
-        If TextBox12.Text = "0,00" Then TextBox12.Text = ""
+        If TextBox16.Text = "0,00" Then TextBox16.Text = ""
     End Sub
 
     Private Sub TextBox17_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox17.KeyPress
@@ -503,7 +506,7 @@ ErrorHandler:  ' Error-handling routine.
     End Sub
 
     Private Sub TextBox17_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBox17.MouseClick
-        If TextBox12.Text = "0,00" Then TextBox12.Text = ""
+        If TextBox17.Text = "0,00" Then TextBox17.Text = ""
     End Sub
 
     Private Sub ComboBox1_KeyPress1(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles ComboBox1.KeyPress
