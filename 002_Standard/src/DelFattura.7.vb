@@ -76,11 +76,10 @@ Partial Public Class DelFattura
 
                 DataGridView1.Rows(come).Cells(7).Value = reader.Item(7)
                 TOT = (reader.Item(4) * reader.Item(5)) - reader.Item(7) + (((reader.Item(4) * reader.Item(5)) - reader.Item(7)) * reader.Item(6))
-                ' Int floors the discount, so only a discount whose whole part is nonzero takes
-                ' this branch. A discount of 0.50 goes to the else branch, where it is subtracted
-                ' from each unit price before multiplying by quantity.
-                If Int(DataGridView1.Rows(come).Cells(7).Value) <> 0 Then
-                    Dim MovimentoQta As Integer
+                ' Any nonzero discount takes this branch, where it is subtracted from the line
+                ' amount before VAT is applied.
+                If DataGridView1.Rows(come).Cells(7).Value <> 0 Then
+                    Dim MovimentoQta As Double
                     Dim MovValDaOrV As Double
                     Dim MovValSotto As Double
                     Dim RicaricoSotto1 As Integer
@@ -153,6 +152,9 @@ Partial Public Class DelFattura
         End If
         Exit Sub
 ERRORE_GESTITO:
+        If objConnection.State = ConnectionState.Open Then
+            objConnection.Close()
+        End If
         ' The log file is created in the startup folder if missing and appended to otherwise. The
         ' time is written without zero padding.
         If Err.Number Then
@@ -303,13 +305,13 @@ ERRORE_GESTITO:
 
         Dim Fattura As Integer
         Dim strsql As String
-        ' Matches on number and year only, without Numerazione, so when several rows share both,
-        ' the first one read is used.
-        strsql = "SELECT ID FROM Fatture WHERE (Numero=? AND Anno=?)"
+        ' Matches on number, year and Numerazione, as the invoice lines are looked up.
+        strsql = "SELECT ID FROM Fatture WHERE (Numero=? AND Anno=? AND Numerazione=?)"
 
         Dim objCommand1 As New OleDbCommand(strsql, objConnection)
         objCommand1.Parameters.AddWithValue("@Numero", ComboBox7.Text)
         objCommand1.Parameters.AddWithValue("@Anno", ComboBox1.Text)
+        objCommand1.Parameters.AddWithValue("@Numerazione", ComboBox10.Text)
         Dim objRead As OleDbDataReader = objCommand1.ExecuteReader
         objRead.Read()
         Fattura = objRead.Item(0)
@@ -348,6 +350,9 @@ ERRORE_GESTITO:
         End If
         Exit Sub
 ERRORE_GESTITO:
+        If objConnection.State = ConnectionState.Open Then
+            objConnection.Close()
+        End If
         If Err.Number Then
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & "" & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim filePath As String = Application.StartupPath & "\Error.log"
