@@ -22,7 +22,7 @@ Partial Public Class DelFattura
         Dim Cmd7 As New OleDb.OleDbCommand
 
 
-        ' The connection is closed again at the end of the page, but only on the normal path, not
+        ' The connection is closed again at the end of the page, on the normal path and also
         ' after a jump to L0.
         If objConnection.State = ConnectionState.Closed Then objConnection.Open()
 
@@ -83,7 +83,9 @@ Partial Public Class DelFattura
         ' from y 111, 10 apart. Without it, the text header uses 11pt bold from y 20, 25 apart.
         If IO.File.Exists(IMGintestazione) = True Then
 
-            e.Graphics.DrawImage(Image.FromFile(IMGintestazione), (40), (10), (200), (100))
+            Dim LogoImg As Image = Image.FromFile(IMGintestazione)
+            e.Graphics.DrawImage(LogoImg, (40), (10), (200), (100))
+            LogoImg.Dispose()
             StringaA = Read8(1).ToString()
             e.Graphics.DrawString(StringaA, Font7, Brushes.Black, 40, 111)
             'NUMERO
@@ -132,8 +134,8 @@ Partial Public Class DelFattura
         'TESTO PARTE SINISTRA SOPRA
         On Error GoTo L0
         ' From the preceding On Error GoTo onward, any error jumps straight to L0. The rest of the
-        ' page, the page counters and the connection close are then skipped, and the error is
-        ' shown and logged.
+        ' page is then skipped, the error is shown and logged, and the page counters and the
+        ' connection are reset there.
         StringaA = TextBox20.Text & " " & TextBox19.Text & " " & TextBox21.Text
         e.Graphics.DrawString(StringaA, Font10, Brushes.Black, 450, 40)
 
@@ -373,7 +375,7 @@ Partial Public Class DelFattura
                     If Split(ImponIva1, ",").GetUpperBound(0) = 1 Then
                         If Imposta1toStamp.LastIndexOf(",") = Imposta1toStamp.Length - 2 Then
                             X = 10
-                            Y = "0"
+                            If CStr(ImponIva1).LastIndexOf(",") = CStr(ImponIva1).Length - 2 Then Y = "0" Else Y = ""
                         ElseIf Imposta1toStamp.LastIndexOf(",") = Imposta1toStamp.Length - 1 Then
                             X = 20
                             Y = "00"
@@ -401,7 +403,7 @@ Partial Public Class DelFattura
                     If Split(ImponIva2, ",").GetUpperBound(0) = 1 Then
                         If Imposta2toStamp.LastIndexOf(",") = Imposta2toStamp.Length - 2 Then
                             X = 10
-                            Y = "0"
+                            If CStr(ImponIva2).LastIndexOf(",") = CStr(ImponIva2).Length - 2 Then Y = "0" Else Y = ""
                         ElseIf Imposta2toStamp.LastIndexOf(",") = Imposta2toStamp.Length - 1 Then
                             X = 20
                             Y = "00"
@@ -431,7 +433,7 @@ Partial Public Class DelFattura
                     If Split(Imposta2, ",").GetUpperBound(0) = 1 Then
                         If Imposta2toStamp.LastIndexOf(",") = Imposta2toStamp.Length - 2 Then
                             X = 10
-                            Y = "0"
+                            If CStr(Imposta2).LastIndexOf(",") = CStr(Imposta2).Length - 2 Then Y = "0" Else Y = ""
                         ElseIf Imposta2toStamp.LastIndexOf(",") = Imposta2toStamp.Length - 1 Then
                             X = 20
                             Y = "00"
@@ -452,7 +454,7 @@ Partial Public Class DelFattura
                     If Split(ImponIva3, ",").GetUpperBound(0) = 1 Then
                         If Imposta3toStamp.LastIndexOf(",") = Imposta3toStamp.Length - 2 Then
                             X = 10
-                            Y = "0"
+                            If CStr(ImponIva3).LastIndexOf(",") = CStr(ImponIva3).Length - 2 Then Y = "0" Else Y = ""
                         ElseIf Imposta3toStamp.LastIndexOf(",") = Imposta3toStamp.Length - 1 Then
                             X = 20
                             Y = "00"
@@ -477,7 +479,7 @@ Partial Public Class DelFattura
                     If Split(Imposta3, ",").GetUpperBound(0) = 1 Then
                         If Imposta3toStamp.LastIndexOf(",") = Imposta3toStamp.Length - 2 Then
                             X = 10
-                            Y = "0"
+                            If CStr(Imposta3).LastIndexOf(",") = CStr(Imposta3).Length - 2 Then Y = "0" Else Y = ""
                         ElseIf Imposta3toStamp.LastIndexOf(",") = Imposta3toStamp.Length - 1 Then
                             X = 20
                             Y = "00"
@@ -498,7 +500,7 @@ Partial Public Class DelFattura
                     If Split(Imposta4toStamp, ",").GetUpperBound(0) = 1 Then
                         If Imposta4toStamp.LastIndexOf(",") = Imposta4toStamp.Length - 2 Then
                             X = 10
-                            Y = "0"
+                            If CStr(ImponIva4).LastIndexOf(",") = CStr(ImponIva4).Length - 2 Then Y = "0" Else Y = ""
                         ElseIf Imposta4toStamp.LastIndexOf(",") = Imposta4toStamp.Length - 1 Then
                             X = 20
                             Y = "00"
@@ -523,7 +525,7 @@ Partial Public Class DelFattura
                     If Split(Imposta4, ",").GetUpperBound(0) = 1 Then
                         If Imposta4toStamp.LastIndexOf(",") = Imposta4toStamp.Length - 2 Then
                             X = 10
-                            Y = "0"
+                            If CStr(Imposta4).LastIndexOf(",") = CStr(Imposta4).Length - 2 Then Y = "0" Else Y = ""
                         ElseIf Imposta4toStamp.LastIndexOf(",") = Imposta4toStamp.Length - 1 Then
                             X = 20
                             Y = "00"
@@ -555,7 +557,7 @@ Partial Public Class DelFattura
             If Split(TotaleImposte, ",").GetUpperBound(0) = 1 Then
                 If TotImpos.LastIndexOf(",") = TotImpos.Length - 2 Then
                     X = 10
-                    Y = "0"
+                    If CStr(TotaleImposte).LastIndexOf(",") = CStr(TotaleImposte).Length - 2 Then Y = "0" Else Y = ""
                 ElseIf TotImpos.LastIndexOf(",") = TotImpos.Length - 1 Then
                     X = 20
                     Y = "00"
@@ -579,7 +581,7 @@ Partial Public Class DelFattura
             If Split(TotImponIva, ",").GetUpperBound(0) = 1 Then
                 If TotPagNoIva.LastIndexOf(",") = TotPagNoIva.Length - 2 Then
                     X = 10
-                    Y = "0"
+                    If CStr(TotImponIva).LastIndexOf(",") = CStr(TotImponIva).Length - 2 Then Y = "0" Else Y = ""
                 ElseIf TotPagNoIva.LastIndexOf(",") = TotPagNoIva.Length - 1 Then
                     X = 20
                     Y = "00"
@@ -599,14 +601,14 @@ Partial Public Class DelFattura
             'spese imballo
             Dim TTotMerce As Double = ((TotImponIva - TotaleImposte) + CDbl(TextBox15.Text * 1) + CDbl(TextBox16.Text * 1) + CDbl(TextBox17.Text * 1))
 
-            TotMerce = TTotMerce.ToString().Substring(0, TotMerce.ToString().IndexOf(",") + 2)
+            TotMerce = TTotMerce.ToString().Substring(0, TTotMerce.ToString().IndexOf(",") + 2)
 
             '----------------------------------------------------------------
             ' aggiustamento migliaia --> sistema i prezzi unitari troppo lunghi per il modulo
             If Split(TTotMerce, ",").GetUpperBound(0) = 1 Then
                 If TotMerce.LastIndexOf(",") = TotMerce.Length - 2 Then
                     X = 10
-                    Y = "0"
+                    If CStr(TTotMerce).LastIndexOf(",") = CStr(TTotMerce).Length - 2 Then Y = "0" Else Y = ""
                 ElseIf TotMerce.LastIndexOf(",") = TotMerce.Length - 1 Then
                     X = 20
                     Y = "00"
@@ -635,7 +637,7 @@ Partial Public Class DelFattura
             If Split(TTotPagDaFAT, ",").GetUpperBound(0) = 1 Then
                 If TotPagDaFAT.LastIndexOf(",") = TotPagDaFAT.Length - 2 Then
                     X = 10
-                    Y = "0"
+                    If CStr(TTotPagDaFAT).LastIndexOf(",") = CStr(TTotPagDaFAT).Length - 2 Then Y = "0" Else Y = ""
                 ElseIf TotPagDaFAT.LastIndexOf(",") = TotPagDaFAT.Length - 1 Then
                     X = 20
                     Y = "00"
@@ -771,8 +773,22 @@ L0:
             "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim FileToPrint As String = Application.StartupPath & "\Error.log"
             File.AppendAllText(FileToPrint, DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - " & "Error Number: " & Err().Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
+            e.HasMorePages = False
+            STARTC = 0
+            ENDC = 0
+            NumPagParziale = 1
+            NumeroRighe = DataGridView1.Rows.Count
+            NumPagine = Int(1 + (DataGridView1.Rows.Count / 20 - 0.01))
+            RIGHEfatte = 0
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
         Else
         End If
+        Font8.Dispose()
+        Font10.Dispose()
+        Font11.Dispose()
+        Font12.Dispose()
+        Font16.Dispose()
+        Font7.Dispose()
 
 
     End Sub
