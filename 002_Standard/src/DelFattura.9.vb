@@ -72,17 +72,22 @@ Partial Public Class DelFattura
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbNewLine & "Contattare il Fornitore del Software per segnalare l'errore.")
             ' Day, month and minute are written without zero padding.
             System.IO.File.AppendAllText(Application.StartupPath & "\Error.log", Date.Now.Day.ToString & "/" & Date.Now.Month.ToString() & "/" & Date.Now.Year.ToString() & " Ora:" & CStr(Date.Now.Hour) & ":" & CStr(Date.Now.Minute) & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbNewLine)
+        Finally
+            If oMySQLConnection1.State = ConnectionState.Open Then
+                oMySQLConnection1.Close()
+            End If
         End Try
     End Sub
     Private Sub UpFatturaOnLine()
 
-        ' This method has no Try, so connection and SQL errors reach the caller.
+        ' This method catches nothing, so connection and SQL errors reach the caller.
         Dim oMySQLConnection1 As New MySql.Data.MySqlClient.MySqlConnection("Data Source=" & Principale.TextBoxDominioFatture.Text & ";Database=" & Principale.TextBoxDataBaseFatture.Text & ";User=" & Principale.TextBoxUserFatture.Text & ";Password=" & Principale.TextBoxPassFatture.Text & ";Connect Timeout=30;")
 
         If oMySQLConnection1.State = ConnectionState.Closed Then
             oMySQLConnection1.Open()
         End If
 
+        Try
         ' The year text must convert to Integer, or this throws before the insert.
         Dim y As Integer = ComboBox1.Text
         Dim NumNeg
@@ -124,9 +129,11 @@ Partial Public Class DelFattura
         Dim daticaricati As MySql.Data.MySqlClient.MySqlDataAdapter
         daticaricati = CMD.ExecuteScalar
 
-        If oMySQLConnection1.State = ConnectionState.Open Then
-            oMySQLConnection1.Close()
-        End If
+        Finally
+            If oMySQLConnection1.State = ConnectionState.Open Then
+                oMySQLConnection1.Close()
+            End If
+        End Try
 
     End Sub
 
