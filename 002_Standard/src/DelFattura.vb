@@ -343,7 +343,8 @@ Err_cmdok_Click:
         ComboBox8.Items.Clear()
 
         Dim dsql As OleDbCommand
-        Dim rs As OleDbDataReader
+        Dim rs As OleDbDataReader = Nothing
+        Dim rsUT As OleDbDataReader = Nothing
         Dim i As Integer
 
         If objConnection.State = ConnectionState.Closed Then objConnection.Open()
@@ -359,7 +360,6 @@ Err_cmdok_Click:
             ' index j to the customer ID.
             sSQL = "SELECT ID,RagioneSociale,Cognome,Nome FROM Anagrafica ORDER BY RagioneSociale, Cognome, Nome"
             Dim dsqlUT As OleDbCommand
-            Dim rsUT As OleDbDataReader
             Dim iCom As Integer
 
             Dim j As Integer
@@ -393,6 +393,9 @@ Err_cmdok_Click:
         Exit Sub
 
 Err_cmdok_Click:
+        If rsUT IsNot Nothing AndAlso Not rsUT.IsClosed Then rsUT.Close()
+        If rs IsNot Nothing AndAlso Not rs.IsClosed Then rs.Close()
+        If objConnection.State <> ConnectionState.Closed Then objConnection.Close()
 
         MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbNewLine & "Contattare il Fornitore del Software per segnalare l'errore.")
 
