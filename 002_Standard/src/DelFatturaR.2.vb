@@ -38,7 +38,7 @@ Partial Public Class DelFatturaR
     Friend WithEvents PictureBox3 As System.Windows.Forms.PictureBox
 
     Private Sub riempidaticlienti()
-        ' Any failure jumps to Scm and skips the close at the end, so the Open below runs only
+        ' Any failure jumps to Scm, which also closes the connection, so the Open below runs only
         ' while the connection is closed.
         On Error GoTo Scm
         If objConnection.State = ConnectionState.Closed Then
@@ -125,6 +125,9 @@ Partial Public Class DelFatturaR
         End If
 Scm:
         If (Err.Number <> 0) Then
+            If objConnection IsNot Nothing AndAlso objConnection.State <> ConnectionState.Closed Then
+                objConnection.Close()
+            End If
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim logfile As String = Application.StartupPath & "\Error.log"
             IO.File.AppendAllText(logfile, Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
