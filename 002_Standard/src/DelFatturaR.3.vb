@@ -162,9 +162,9 @@ Partial Public Class DelFatturaR
                     Dim lunghezza As Integer
                     lunghezza = 0
 
-                    ' The line count is the length divided by 36, floored, plus one. For example,
-                    ' 50 characters gives Int(1.39) + 1 = 2 chunks, of 35 and 15 characters.
-                    Cicli = Int(DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length / 36) + 1
+                    ' The line count is the length divided by 35, floored, plus one. For example,
+                    ' 50 characters gives Int(1.43) + 1 = 2 chunks, of 35 and 15 characters.
+                    Cicli = Int(DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length / 35) + 1
                     ' Divido il titolo in righe di 35 caratteri
                     For q = 0 To Cicli - 1
                         ' Every chunk except the last takes exactly 35 characters. The last chunk
@@ -265,7 +265,7 @@ Partial Public Class DelFatturaR
                     If UBound(Split(CStr(TOTImp1), ",")) = 1 Then
                         If Imponibile111.LastIndexOf(",") = Imponibile111.Length - 2 Then
                             X = 10
-                            Est = "0"
+                            If CStr(TOTImp1).LastIndexOf(",") = CStr(TOTImp1).Length - 2 Then Est = "0" Else Est = ""
                         ElseIf Imponibile111.LastIndexOf(",") = Imponibile111.Length - 1 Then
                             X = 20
                             Est = "00"
@@ -290,7 +290,7 @@ Partial Public Class DelFatturaR
                     If UBound(Split(CStr(TOTImp2), ",")) = 1 Then
                         If Imponibile222.LastIndexOf(",") = Imponibile222.Length - 2 Then
                             X = 10
-                            Est = "0"
+                            If CStr(TOTImp2).LastIndexOf(",") = CStr(TOTImp2).Length - 2 Then Est = "0" Else Est = ""
                         ElseIf Imponibile222.LastIndexOf(",") = Imponibile222.Length - 1 Then
                             X = 20
                             Est = "00"
@@ -312,7 +312,7 @@ Partial Public Class DelFatturaR
                     If UBound(Split(CStr(Iva2), ",")) = 1 Then
                         If Iva2222.LastIndexOf(",") = Iva2222.Length - 2 Then
                             X = 10
-                            Est = "0"
+                            If CStr(Iva2).LastIndexOf(",") = CStr(Iva2).Length - 2 Then Est = "0" Else Est = ""
                         ElseIf Iva2222.LastIndexOf(",") = Iva2222.Length - 1 Then
                             X = 20
                             Est = "00"
@@ -330,7 +330,7 @@ Partial Public Class DelFatturaR
                     If UBound(Split(CStr(TOTImp3), ",")) = 1 Then
                         If Imponibile3.LastIndexOf(",") = Imponibile3.Length - 2 Then
                             X = 10
-                            Est = "0"
+                            If CStr(TOTImp3).LastIndexOf(",") = CStr(TOTImp3).Length - 2 Then Est = "0" Else Est = ""
                         ElseIf Imponibile3.LastIndexOf(",") = Imponibile3.Length - 1 Then
                             X = 20
                             Est = "00"
@@ -351,7 +351,7 @@ Partial Public Class DelFatturaR
                     If UBound(Split(CStr(Iva3), ",")) = 1 Then
                         If Iva3333.LastIndexOf(",") = Iva3333.Length - 2 Then
                             X = 10
-                            Est = "0"
+                            If CStr(Iva3).LastIndexOf(",") = CStr(Iva3).Length - 2 Then Est = "0" Else Est = ""
                         ElseIf Iva3333.LastIndexOf(",") = Iva3333.Length - 1 Then
                             X = 20
                             Est = "00"
@@ -369,7 +369,7 @@ Partial Public Class DelFatturaR
                     If UBound(Split(Imponibile4, ",")) = 1 Then
                         If Imponibile4.LastIndexOf(",") = Imponibile4.Length - 2 Then
                             X = 10
-                            Est = "0"
+                            If CStr(Imponibile2).LastIndexOf(",") = CStr(Imponibile2).Length - 2 Then Est = "0" Else Est = ""
                         ElseIf Imponibile4.LastIndexOf(",") = Imponibile4.Length - 1 Then
                             X = 20
                             Est = "00"
@@ -390,7 +390,7 @@ Partial Public Class DelFatturaR
                     If UBound(Split(CStr(Iva4), ",")) = 1 Then
                         If Iva4444.LastIndexOf(",") = Iva4444.Length - 2 Then
                             X = 10
-                            Est = "0"
+                            If CStr(Iva4).LastIndexOf(",") = CStr(Iva4).Length - 2 Then Est = "0" Else Est = ""
                         ElseIf Iva4444.LastIndexOf(",") = Iva4444.Length - 1 Then
                             X = 20
                             Est = "00"
@@ -413,7 +413,7 @@ Partial Public Class DelFatturaR
             If UBound(Split(CStr(Iva111), ",")) = 1 Then
                 If Iva11111.LastIndexOf(",") = Iva11111.Length - 2 Then
                     X = 10
-                    Est = "0"
+                    If CStr(Iva111).LastIndexOf(",") = CStr(Iva111).Length - 2 Then Est = "0" Else Est = ""
                 ElseIf Iva11111.LastIndexOf(",") = Iva11111.Length - 1 Then
                     X = 20
                     Est = "00"
@@ -432,7 +432,7 @@ Partial Public Class DelFatturaR
             If UBound(Split(CStr(TOTImp111), ",")) = 1 Then
                 If Impo222.LastIndexOf(",") = Impo222.Length - 2 Then
                     X = 10
-                    Est = "0"
+                    If CStr(TOTImp111).LastIndexOf(",") = CStr(TOTImp111).Length - 2 Then Est = "0" Else Est = ""
                 ElseIf Impo222.LastIndexOf(",") = Impo222.Length - 1 Then
                     X = 20
                     Est = "00"
@@ -448,11 +448,11 @@ Partial Public Class DelFatturaR
             ' Multiplying by 1 forces the text to a number. An empty or non-numeric box raises and
             ' goes to errore.
             TOTFat = TOTImp111 - Iva111 + TextBox15.Text * 1 + TextBox16.Text * 1 + TextBox17.Text * 1
-            Impo5 = TOTFat.ToString.Substring(0, Impo5.ToString.IndexOf(",") + 2)
+            Impo5 = TOTFat.ToString.Substring(0, TOTFat.ToString.IndexOf(",") + 2)
             If UBound(Split(CStr(TOTFat), ",")) = 1 Then
                 If Impo5.LastIndexOf(",") = Impo5.Length - 2 Then
                     X = 10
-                    Est = "0"
+                    If CStr(TOTFat).LastIndexOf(",") = CStr(TOTFat).Length - 2 Then Est = "0" Else Est = ""
                 ElseIf Impo5.LastIndexOf(",") = Impo5.Length - 1 Then
                     X = 20
                     Est = "00"
@@ -472,7 +472,7 @@ Partial Public Class DelFatturaR
             If UBound(Split(CStr(TotaleIva), ",")) = 1 Then
                 If TotaleIvaStr.LastIndexOf(",") = TotaleIvaStr.Length - 2 Then
                     X = 10
-                    Est = "0"
+                    If CStr(TotaleIva).LastIndexOf(",") = CStr(TotaleIva).Length - 2 Then Est = "0" Else Est = ""
                 ElseIf TotaleIvaStr.LastIndexOf(",") = TotaleIvaStr.Length - 1 Then
                     X = 20
                     Est = "00"
@@ -588,6 +588,15 @@ errore:
         Else
 
         End If
+        If Not dataReader5 Is Nothing AndAlso Not dataReader5.IsClosed Then dataReader5.Close()
+        If Not dataReader2 Is Nothing AndAlso Not dataReader2.IsClosed Then dataReader2.Close()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
+        myFont.Dispose()
+        myFont2.Dispose()
+        myFont5.Dispose()
+        myFont7.Dispose()
+        myFont4B.Dispose()
+        myFont6.Dispose()
     End Sub
 
 
