@@ -97,6 +97,8 @@ ErrorHandler:
             IO.File.AppendAllText(file, String.Concat(scrivierror))
         Else
         End If
+        If reader IsNot Nothing AndAlso Not reader.IsClosed Then reader.Close()
+        If objConnection.State <> ConnectionState.Closed Then objConnection.Close()
     End Sub
     Private Sub riempiPagamento()
         On Error GoTo ErrorHandler
@@ -139,6 +141,8 @@ ErrorHandler:
             IO.File.AppendAllText(file, String.Concat(scrivierror))
         Else
         End If
+        If reader IsNot Nothing AndAlso Not reader.IsClosed Then reader.Close()
+        If objConnection.State <> ConnectionState.Closed Then objConnection.Close()
     End Sub
     Private Sub TextBox10_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox10.KeyPress
         ' Accepts only digits, backspace (8) and the comma (44), the decimal separator used
@@ -218,15 +222,14 @@ ErrorHandler:
     End Sub
     Private Sub ComboBox2_SelectedIndexChanged(sender As Object, e As System.EventArgs) Handles ComboBox2.SelectedIndexChanged
         On Error Resume Next
-        ' Here the discount is compared with the unit price alone, not with quantity × price.
         Dim sconto As Double = CDbl(TextBox14.Text)
-        Dim prezzototale As Double = CDbl(TextBox12.Text)
+        Dim prezzototale As Double = CDbl(TextBox12.Text) * 1 * TextBox10.Text
         If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And sconto <= prezzototale Then Button5.Enabled = True Else Button5.Enabled = False
     End Sub
     Private Sub ComboBox3_SelectedIndexChanged(sender As Object, e As System.EventArgs) Handles ComboBox3.SelectedIndexChanged
         On Error Resume Next
         Dim sconto As Double = CDbl(TextBox14.Text)
-        Dim prezzototale As Double = CDbl(TextBox12.Text)
+        Dim prezzototale As Double = CDbl(TextBox12.Text) * 1 * TextBox10.Text
         If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And sconto <= prezzototale Then Button5.Enabled = True Else Button5.Enabled = False
 
         ' An exempt rate needs the extra exemption fields, so they are shown.
