@@ -22,7 +22,7 @@ Partial Public Class DelFatturaR
                 ' Column 5 holds the VAT rate as text. "Esente", "4", "10" and "20" pick summary
                 ' rows 0 to 3. Any other text leaves ayy at 0, so the Esente row is the one
                 ' reduced.
-                Dim AIVA As String = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value.ToString
+                Dim AIVA As String = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(6).Value.ToString
                 If AIVA = "Esente" Then
                     ayy = 0
                     IVA = 0
@@ -37,17 +37,17 @@ Partial Public Class DelFatturaR
                     IVA = 20
 
                 End If
-                ' Cells 4, 6 and 7 of the line come off columns 0, 2 and 3 of its VAT row. For
+                ' Cells 5, 7 and 8 of the line come off columns 0, 2 and 3 of its VAT row. For
                 ' example, 100,00 in column 0 less a line amount of 30,00 leaves 70,00. The cells
                 ' may hold text such as "0,00", and late-bound subtraction converts it using the
                 ' current culture, so the comma is read as the decimal mark only under a
                 ' comma-decimal culture.
-                DataGridView2.Rows(ayy).Cells(0).Value = DataGridView2.Rows(ayy).Cells(0).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(4).Value
-                DataGridView2.Rows(ayy).Cells(2).Value = DataGridView2.Rows(ayy).Cells(2).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(6).Value
-                DataGridView2.Rows(ayy).Cells(3).Value = DataGridView2.Rows(ayy).Cells(3).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value
+                DataGridView2.Rows(ayy).Cells(0).Value = DataGridView2.Rows(ayy).Cells(0).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value
+                DataGridView2.Rows(ayy).Cells(2).Value = DataGridView2.Rows(ayy).Cells(2).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value
+                DataGridView2.Rows(ayy).Cells(3).Value = DataGridView2.Rows(ayy).Cells(3).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(8).Value
 
-                DataGridView3.Rows(0).Cells(0).Value = DataGridView3.Rows(0).Cells(0).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(6).Value
-                DataGridView3.Rows(0).Cells(1).Value = DataGridView3.Rows(0).Cells(1).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value
+                DataGridView3.Rows(0).Cells(0).Value = DataGridView3.Rows(0).Cells(0).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value
+                DataGridView3.Rows(0).Cells(1).Value = DataGridView3.Rows(0).Cells(1).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(8).Value
 
                 ' The row is removed only after the totals are updated, because every read above
                 ' goes through CurrentRow. Removing it first would make them read the next row.
@@ -255,6 +255,8 @@ Err_Renamed:
         End If
 Err_Renamed:
         If Err.Number <> 0 Then
+            If Not NewReader Is Nothing AndAlso Not NewReader.IsClosed Then NewReader.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & ControlChars.NewLine & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim errorFilePath As String
             errorFilePath = Application.StartupPath & "\Error.log"
@@ -398,8 +400,8 @@ Err_Renamed:
     End Sub
 
     Private Sub TextBox15_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBox15.MouseClick
-        If TextBox12.Text = "0,00" Then
-            TextBox12.Text = ""
+        If TextBox15.Text = "0,00" Then
+            TextBox15.Text = ""
         End If
     End Sub
     Private Sub TextBox16_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox16.KeyPress
@@ -410,8 +412,8 @@ Err_Renamed:
     End Sub
 
     Private Sub TextBox16_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBox16.MouseClick
-        If TextBox12.Text = "0,00" Then
-            TextBox12.Text = ""
+        If TextBox16.Text = "0,00" Then
+            TextBox16.Text = ""
         End If
     End Sub
     Private Sub TextBox17_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox17.KeyPress
@@ -422,8 +424,8 @@ Err_Renamed:
     End Sub
 
     Private Sub TextBox17_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBox17.MouseClick
-        If TextBox12.Text = "0,00" Then
-            TextBox12.Text = ""
+        If TextBox17.Text = "0,00" Then
+            TextBox17.Text = ""
         End If
     End Sub
 
