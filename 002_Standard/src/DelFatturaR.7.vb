@@ -198,6 +198,8 @@ Partial Public Class DelFatturaR
 
         Exit Sub
 L0:
+        If dbDataREADER IsNot Nothing AndAlso Not dbDataREADER.IsClosed Then dbDataREADER.Close()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
         If Err.Number <> 0 Then
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbNewLine & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim sPath As String = Application.StartupPath & "\Error.log"
