@@ -26,7 +26,7 @@ Partial Public Class DelFatturaR
         Dim Impo As String
 
         ' All queries on this page share objConnection. It is opened here if closed and closed
-        ' again only at the end of a page that completes.
+        ' again at the end of the page, also when the page stops on an error.
         If objConnection.State = ConnectionState.Closed Then objConnection.Open()
         objCommand.Connection = objConnection
 
@@ -152,7 +152,7 @@ Partial Public Class DelFatturaR
         ' STARTC and ENDC keep their values between PrintPage calls. Each page advances by 20
         ' rows, and the last page stops at NumeroRighe. With 45 rows, the pages cover rows 0-19,
         ' 20-39 and 40-44.
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             STARTC = ENDC
             ENDC = NumeroRighe
         Else
@@ -191,7 +191,7 @@ Partial Public Class DelFatturaR
             End If
         Next
         '***************************SE L'ULTIMA RIGA INSERISCO IL FOOTER ************
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             '***Prima di stabilire la riga di Appoggio Faccio una Somma
             sommaImp1 = 0.0
             sommaImp2 = 0.0
@@ -238,7 +238,7 @@ Partial Public Class DelFatturaR
                     If UBound(Split(CStr(sommaImp1), ",")) = 1 Then
                         If VSimp1.LastIndexOf(",") = VSimp1.Length - 2 Then
                             X = 10
-                            Impo = "0"
+                            If CStr(sommaImp1).LastIndexOf(",") = CStr(sommaImp1).Length - 2 Then Impo = "0" Else Impo = ""
                         ElseIf VSimp1.LastIndexOf(",") = VSimp1.Length - 1 Then
                             X = 20
                             Impo = "00"
@@ -263,7 +263,7 @@ Partial Public Class DelFatturaR
                     If UBound(Split(CStr(sommaImp2), ",")) = 1 Then
                         If VSimp2.LastIndexOf(",") = VSimp2.Length - 2 Then
                             X = 10
-                            Impo = "0"
+                            If CStr(sommaImp2).LastIndexOf(",") = CStr(sommaImp2).Length - 2 Then Impo = "0" Else Impo = ""
                         ElseIf VSimp2.LastIndexOf(",") = VSimp2.Length - 1 Then
                             X = 20
                             Impo = "00"
@@ -286,7 +286,7 @@ Partial Public Class DelFatturaR
                     If UBound(Split(CStr(VariabileNegativa), ",")) = 1 Then
                         If Vscontoriga.LastIndexOf(",") = Vscontoriga.Length - 2 Then
                             X = 10
-                            Impo = "0"
+                            If CStr(VariabileNegativa).LastIndexOf(",") = CStr(VariabileNegativa).Length - 2 Then Impo = "0" Else Impo = ""
                         ElseIf Vscontoriga.LastIndexOf(",") = Vscontoriga.Length - 1 Then
                             X = 20
                             Impo = "00"
@@ -302,7 +302,7 @@ Partial Public Class DelFatturaR
                     If UBound(Split(CStr(sommaImp3), ",")) = 1 Then
                         If VSimp3.LastIndexOf(",") = VSimp3.Length - 2 Then
                             X = 10
-                            Impo = "0"
+                            If CStr(sommaImp3).LastIndexOf(",") = CStr(sommaImp3).Length - 2 Then Impo = "0" Else Impo = ""
                         ElseIf VSimp3.LastIndexOf(",") = VSimp3.Length - 1 Then
                             X = 20
                             Impo = "00"
@@ -321,7 +321,7 @@ Partial Public Class DelFatturaR
                     If UBound(Split(CStr(VariabileNegativa2), ",")) = 1 Then
                         If VSimp1.LastIndexOf(",") = VSimp1.Length - 2 Then
                             X = 10
-                            Impo = "0"
+                            If CStr(VariabileNegativa2).LastIndexOf(",") = CStr(VariabileNegativa2).Length - 2 Then Impo = "0" Else Impo = ""
                         ElseIf VSimp1.LastIndexOf(",") = VSimp1.Length - 1 Then
                             X = 20
                             Impo = "00"
@@ -337,7 +337,7 @@ Partial Public Class DelFatturaR
                     If UBound(Split(CStr(sommaImp4), ",")) = 1 Then
                         If VSimp2.LastIndexOf(",") = VSimp2.Length - 2 Then
                             X = 10
-                            Impo = "0"
+                            If CStr(sommaImp4).LastIndexOf(",") = CStr(sommaImp4).Length - 2 Then Impo = "0" Else Impo = ""
                         ElseIf VSimp2.LastIndexOf(",") = VSimp2.Length - 1 Then
                             X = 20
                             Impo = "00"
@@ -356,7 +356,7 @@ Partial Public Class DelFatturaR
                     If UBound(Split(CStr(VariabileNegativa3), ",")) = 1 Then
                         If VSimp3.LastIndexOf(",") = VSimp3.Length - 2 Then
                             X = 10
-                            Impo = "0"
+                            If CStr(VariabileNegativa3).LastIndexOf(",") = CStr(VariabileNegativa3).Length - 2 Then Impo = "0" Else Impo = ""
                         ElseIf VSimp3.LastIndexOf(",") = VSimp3.Length - 1 Then
                             X = 20
                             Impo = "00"
@@ -377,7 +377,7 @@ Partial Public Class DelFatturaR
             If UBound(Split(CStr(sommaImponibileTotale), ",")) = 1 Then
                 If VSimp4.LastIndexOf(",") = VSimp4.Length - 2 Then
                     X = 10
-                    Impo = "0"
+                    If CStr(sommaImponibileTotale).LastIndexOf(",") = CStr(sommaImponibileTotale).Length - 2 Then Impo = "0" Else Impo = ""
                 ElseIf VSimp4.LastIndexOf(",") = VSimp4.Length - 1 Then
                     X = 20
                     Impo = "00"
@@ -396,7 +396,7 @@ Partial Public Class DelFatturaR
             If UBound(Split(CStr(TotaleLira), ",")) = 1 Then
                 If StringaImponibileTotale.LastIndexOf(",") = StringaImponibileTotale.Length - 2 Then
                     X = 10
-                    Impo = "0"
+                    If CStr(TotaleLira).LastIndexOf(",") = CStr(TotaleLira).Length - 2 Then Impo = "0" Else Impo = ""
                 ElseIf StringaImponibileTotale.LastIndexOf(",") = StringaImponibileTotale.Length - 1 Then
                     X = 20
                     Impo = "00"
@@ -418,7 +418,7 @@ Partial Public Class DelFatturaR
             If UBound(Split(CStr(TotalePagato), ",")) = 1 Then
                 If Netto.LastIndexOf(",") = Netto.Length - 2 Then
                     X = 10
-                    Impo = "0"
+                    If CStr(TotalePagato).LastIndexOf(",") = CStr(TotalePagato).Length - 2 Then Impo = "0" Else Impo = ""
                 ElseIf Netto.LastIndexOf(",") = Netto.Length - 1 Then
                     X = 20
                     Impo = "00"
@@ -436,7 +436,7 @@ Partial Public Class DelFatturaR
             If UBound(Split(CStr(TotSconti), ",")) = 1 Then
                 If STRSconto.LastIndexOf(",") = STRSconto.Length - 2 Then
                     X = 10
-                    Impo = "0"
+                    If CStr(TotSconti).LastIndexOf(",") = CStr(TotSconti).Length - 2 Then Impo = "0" Else Impo = ""
                 ElseIf STRSconto.LastIndexOf(",") = STRSconto.Length - 1 Then
                     X = 20
                     Impo = "00"
@@ -530,10 +530,25 @@ Partial Public Class DelFatturaR
         End If
 
         If objConnection.State = ConnectionState.Open Then objConnection.Close()
+        For Each F As System.Drawing.Font In New System.Drawing.Font() {FontPOS, FontPOS1, FontPOS2, FontPOS3, FontPOS5, FontPOS6}
+            If F IsNot Nothing Then F.Dispose()
+        Next
         Exit Sub
 Errore:
-        ' The error path leaves HasMorePages False, so printing stops. STARTC, ENDC,
-        ' NumPagParziale and RIGHEfatte keep their current values.
+        ' The error path leaves HasMorePages False, so printing stops. The paging state is reset
+        ' as at the end of a job, so the next print job starts again at page 1.
+        If objReader1 IsNot Nothing AndAlso Not objReader1.IsClosed Then objReader1.Close()
+        If objReader IsNot Nothing AndAlso Not objReader.IsClosed Then objReader.Close()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
+        For Each F As System.Drawing.Font In New System.Drawing.Font() {FontPOS, FontPOS1, FontPOS2, FontPOS3, FontPOS5, FontPOS6}
+            If F IsNot Nothing Then F.Dispose()
+        Next
+        STARTC = 0
+        ENDC = 0
+        NumPagParziale = 1
+        NumeroRighe = DataGridView1.Rows.Count
+        NumPagine = Int(1 + ((DataGridView1.Rows.Count / 20) - 0.01))
+        RIGHEfatte = 0
         If Err.Number <> 0 Then
             MsgBox("Unexpected error" & Err.Number.ToString & _
                    " in Form " + Me.Name.ToString + _
