@@ -167,8 +167,8 @@ Partial Public Class DelFatturaR
                 ComboBox6.Items.Add(ARTIVA)
             Next
 
-            Reader2.Close()
         End If
+        Reader2.Close()
 
 
         ' Each filler closes the shared connection when done, so the next one reopens it.
@@ -256,6 +256,8 @@ Partial Public Class DelFatturaR
 ' "5/3/2024 Ora:9:7 - Error Number: ...". Minutes are not zero-padded.
 riempisenonehai:
         Dim strError As String
+        If ReaderCount IsNot Nothing AndAlso Not ReaderCount.IsClosed Then ReaderCount.Close()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
         If Err.Number <> 0 Then
             strError = "Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & Chr(13) & Chr(10) & "Contattare il Fornitore del Software per segnalare l'errore."
             MsgBox(strError)
