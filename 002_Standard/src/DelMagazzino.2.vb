@@ -13,7 +13,7 @@ Public Class DelMagazzino
     ''' </summary>
     Dim MAGAZZINO(50000) As Integer
     ''' <summary>
-    ''' Set by controllamagazzino. 1 means the warehouse still holds stock and must not be deleted,
+    ''' Set by controllamagazzino. 1 means the warehouse still holds stock, or the check failed, and must not be deleted,
     ''' 0 means it can be deleted. Button1_Click resets it to 0.
     ''' </summary>
     Dim VUOTO As Integer = 0
@@ -94,6 +94,9 @@ fine:
 errore:
 
         If Err.Number <> 0 Then
+            If objConnection.State = ConnectionState.Open Then
+                objConnection.Close()
+            End If
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim percorso As String
             percorso = Application.StartupPath & "\Error.log"
@@ -348,7 +351,7 @@ errore:
             DtRd11.Close()
         End If
 
-        strQuery = "SELECT count(*) FROM Movimenti WHERE Tipologia='SPOSTAMENTO' and Magazzino2=" & MAGAZZINO(ComboBox1.SelectedIndex)
+        strQuery = "SELECT count(*) FROM Movimenti WHERE Tipologia='SPOSTAMENTO' and Magazzino1<>Magazzino2 and (Magazzino1=" & MAGAZZINO(ComboBox1.SelectedIndex) & " or Magazzino2=" & MAGAZZINO(ComboBox1.SelectedIndex) & ")"
         Cmd3 = New OleDbCommand(strQuery, objConnection)
         DtRd3 = Cmd3.ExecuteReader
         DtRd3.Read()
@@ -357,9 +360,9 @@ errore:
 
         PRODOTTOMOVIMENTATO = 0
         If intRecords > 0 Then
-            ' Transfers count as outgoing only when this warehouse is the source (Magazzino1) and
-            ' the destination is a different warehouse.
-            strQuery = "SELECT sum(Quantita) FROM Movimenti WHERE Tipologia='SPOSTAMENTO' and Magazzino1=" & MAGAZZINO(ComboBox1.SelectedIndex) & " and Magazzino2<>" & MAGAZZINO(ComboBox1.SelectedIndex)
+            ' Transfers between different warehouses count as outgoing when this warehouse is the
+            ' source (Magazzino1) and as incoming when it is the destination (Magazzino2).
+            strQuery = "SELECT sum(IIf(Magazzino1=" & MAGAZZINO(ComboBox1.SelectedIndex) & ", Quantita, -Quantita)) FROM Movimenti WHERE Tipologia='SPOSTAMENTO' and Magazzino1<>Magazzino2 and (Magazzino1=" & MAGAZZINO(ComboBox1.SelectedIndex) & " or Magazzino2=" & MAGAZZINO(ComboBox1.SelectedIndex) & ")"
             Dim Cmd12 As OleDbCommand
             Dim DtRd12 As OleDbDataReader
             Cmd12 = New OleDbCommand(strQuery, objConnection)
@@ -370,7 +373,7 @@ errore:
         End If
 
 
-        ' Stock is loads minus unloads minus transfers out. Example: 100 in, 60 out and 40 moved
+        ' Stock is loads minus unloads minus net transfers out (out less in). Example: 100 in, 60 out and 40 moved
         ' gives 100 > 100, which is false, so deletion is allowed. With 30 moved it gives 100 >
         ' 90, so deletion is blocked.
         If PRODOTTOIN > (PRODOTTOOUT + PRODOTTOMOVIMENTATO) Then
@@ -389,6 +392,10 @@ fine:
 
 errore:
         If Err.Number <> 0 Then
+            VUOTO = 1
+            If objConnection.State = ConnectionState.Open Then
+                objConnection.Close()
+            End If
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim percorso As String
             percorso = Application.StartupPath & "\Error.log"
