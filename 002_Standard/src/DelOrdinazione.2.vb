@@ -128,6 +128,13 @@ Chiudi:
         Else
             'Nothing
         End If
+
+        If reader IsNot Nothing AndAlso Not reader.IsClosed Then reader.Close()
+        If reader0 IsNot Nothing AndAlso Not reader0.IsClosed Then reader0.Close()
+        If reader1 IsNot Nothing AndAlso Not reader1.IsClosed Then reader1.Close()
+        If objConnection.State = ConnectionState.Open Then
+            objConnection.Close()
+        End If
     End Sub
 
     'Richiamo la procedura per la stampa ordine
