@@ -66,7 +66,9 @@ Partial Public Class DelOrdinazione
         Dim myString = CType(dbread.Item(10), String)
         If IO.File.Exists(myString) Then
 
-            e.Graphics.DrawImage(Image.FromFile(myString), 40, 10, 200, 100)
+            Dim logo As Image = Image.FromFile(myString)
+            e.Graphics.DrawImage(logo, 40, 10, 200, 100)
+            logo.Dispose()
             ncol = dbread(1).ToString
             e.Graphics.DrawString(ncol, MyFont7grassetto, Brushes.Black, 40, 111)
             ncol = dbread(2).ToString + "   N° " + dbread(3).ToString
@@ -323,7 +325,7 @@ Partial Public Class DelOrdinazione
                     TOTIVASC = TOTASSIMPON1.ToString.Substring(0, TOTASSIMPON1.ToString.IndexOf(",") + 2)
 
                     If UBound(Split(TOTASSIMPON1, ",")) = 1 Then
-                        If TOTIVASC.LastIndexOf(",") = TOTIVASC.Length - 2 Then
+                        If TOTASSIMPON1.ToString.LastIndexOf(",") = TOTASSIMPON1.ToString.Length - 2 Then
                             x = 10
                             y = "0"
                         ElseIf TOTIVASC.LastIndexOf(",") = TOTIVASC.Length - 1 Then
@@ -351,7 +353,7 @@ Partial Public Class DelOrdinazione
 
 
                     If UBound(Split(TOTASSIMPON2, ",")) = 1 Then
-                        If TOTIVAC.LastIndexOf(",") = TOTIVAC.Length - 2 Then
+                        If TOTASSIMPON2.ToString.LastIndexOf(",") = TOTASSIMPON2.ToString.Length - 2 Then
                             x = 10
                             y = "0"
                         ElseIf TOTIVAC.LastIndexOf(",") = TOTIVAC.Length - 1 Then
@@ -377,7 +379,7 @@ Partial Public Class DelOrdinazione
 
 
                     If UBound(Split(TOTIVA2ST, ",")) = 1 Then
-                        If TOTALEIVA.LastIndexOf(",") = TOTALEIVA.Length - 2 Then
+                        If TOTIVA2ST.ToString.LastIndexOf(",") = TOTIVA2ST.ToString.Length - 2 Then
                             x = 10
                             y = "0"
                         ElseIf TOTALEIVA.LastIndexOf(",") = TOTALEIVA.Length - 1 Then
@@ -397,7 +399,7 @@ Partial Public Class DelOrdinazione
 
 
                     If UBound(Split(TOTASSIMPON3, ",")) = 1 Then
-                        If TOTIVASCO.LastIndexOf(",") = TOTIVASCO.Length - 2 Then
+                        If TOTASSIMPON3.ToString.LastIndexOf(",") = TOTASSIMPON3.ToString.Length - 2 Then
                             x = 10
                             y = "0"
                         ElseIf TOTIVASCO.LastIndexOf(",") = TOTIVASCO.Length - 1 Then
@@ -419,7 +421,7 @@ Partial Public Class DelOrdinazione
                     TOTALEIVA = TOTIVA3ST.ToString.Substring(0, TOTIVA3ST.ToString.IndexOf(",") + 2)
 
                     If UBound(Split(TOTIVA3ST, ",")) = 1 Then
-                        If TOTALEIVA.LastIndexOf(",") = TOTALEIVA.Length - 2 Then
+                        If TOTIVA3ST.ToString.LastIndexOf(",") = TOTIVA3ST.ToString.Length - 2 Then
                             x = 10
                             y = "0"
                         ElseIf TOTALEIVA.LastIndexOf(",") = TOTALEIVA.Length - 1 Then
@@ -439,7 +441,7 @@ Partial Public Class DelOrdinazione
 
 
                     If UBound(Split(TOTIVASCO, ",")) = 1 Then
-                        If TOTIVASCO.LastIndexOf(",") = TOTIVASCO.Length - 2 Then
+                        If TOTASSIMPON4.ToString.LastIndexOf(",") = TOTASSIMPON4.ToString.Length - 2 Then
                             x = 10
                             y = "0"
                         ElseIf TOTIVASCO.LastIndexOf(",") = TOTIVASCO.Length - 1 Then
@@ -461,7 +463,7 @@ Partial Public Class DelOrdinazione
                     TOTALEIVA = TOTIVA4ST.ToString.Substring(0, TOTIVA4ST.ToString.IndexOf(",") + 2)
 
                     If UBound(Split(TOTIVA4ST, ",")) = 1 Then
-                        If TOTALEIVA.LastIndexOf(",") = TOTALEIVA.Length - 2 Then
+                        If TOTIVA4ST.ToString.LastIndexOf(",") = TOTIVA4ST.ToString.Length - 2 Then
                             x = 10
                             y = "0"
                         ElseIf TOTALEIVA.LastIndexOf(",") = TOTALEIVA.Length - 1 Then
@@ -488,7 +490,7 @@ Partial Public Class DelOrdinazione
 
 
             If UBound(Split(TOTIVAS, ",")) = 1 Then
-                If TOTIVASCO.LastIndexOf(",") = TOTIVASCO.Length - 2 Then
+                If TOTIVAS.ToString.LastIndexOf(",") = TOTIVAS.ToString.Length - 2 Then
                     x = 10
                     y = "0"
                 ElseIf TOTIVASCO.LastIndexOf(",") = TOTIVASCO.Length - 1 Then
@@ -512,7 +514,7 @@ Partial Public Class DelOrdinazione
             TOTIVASC = TOTSC.ToString.Substring(0, TOTSC.ToString.IndexOf(",") + 2)
 
             If UBound(Split(TOTSC, ",")) = 1 Then
-                If TOTIVASC.LastIndexOf(",") = TOTIVASC.Length - 2 Then
+                If TOTSC.ToString.LastIndexOf(",") = TOTSC.ToString.Length - 2 Then
                     x = 10
                     y = "0"
                 ElseIf TOTIVASC.LastIndexOf(",") = TOTIVASC.Length - 1 Then
@@ -534,11 +536,11 @@ Partial Public Class DelOrdinazione
             ' non-numeric box makes CDbl raise, which jumps to errorHandler and skips the rest of
             ' the page.
             TOTTT = (TOTSC) - TOTIVAS + (CDbl(TextBox15.Text) * 1) + (CDbl(TextBox16.Text) * 1) + (CDbl(TextBox17.Text) * 1)
-            TOTSCO = TOTTT.ToString.Substring(0, TOTSCO.ToString.IndexOf(",") + 2)
+            TOTSCO = TOTTT.ToString.Substring(0, TOTTT.ToString.IndexOf(",") + 2)
 
 
             If UBound(Split(TOTTT, ",")) = 1 Then
-                If TOTSCO.LastIndexOf(",") = TOTSCO.Length - 2 Then
+                If TOTTT.ToString.LastIndexOf(",") = TOTTT.ToString.Length - 2 Then
                     x = 10
                     y = "0"
                 ElseIf TOTSCO.LastIndexOf(",") = TOTSCO.Length - 1 Then
@@ -562,7 +564,7 @@ Partial Public Class DelOrdinazione
 
 
             If UBound(Split(TOTIVASC3, ",")) = 1 Then
-                If TOTIVASC.LastIndexOf(",") = TOTIVASC.Length - 2 Then
+                If TOTIVASC3.ToString.LastIndexOf(",") = TOTIVASC3.ToString.Length - 2 Then
                     x = 10
                     y = "0"
                 ElseIf TOTIVASC.LastIndexOf(",") = TOTIVASC.Length - 1 Then
@@ -676,6 +678,8 @@ Partial Public Class DelOrdinazione
 ' logged.
 errorHandler:
         If Err.Number Then
+            If dbread IsNot Nothing AndAlso Not dbread.IsClosed Then dbread.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbNewLine & "Contattare il Fornitore del Software per segnalare l'errore.")
             ' Appends one line per failure to Error.log in the application folder.
             IO.File.AppendAllText(Application.StartupPath & "\Error.log", Now.Day.ToString & "/" & Now.Month.ToString & "/" & Now.Year.ToString & " Ora:" & Now.Hour & ":" & Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbNewLine)
