@@ -222,7 +222,7 @@ L0:
 
         On Error Resume Next
         ' An empty or partial field such as "," makes the conversion fail. Resume Next skips the
-        ' assignment and the variable stays 0, so the Text <> "" tests below are what keep Button5
+        ' assignment and the variable stays 0, so the IsNumeric tests below are what keep Button5
         ' off.
         Dim _totalearti As Double = TextBox14.Text * 1
         Dim _totaleimpo As Double = TextBox12.Text * 1 * TextBox10.Text
@@ -230,7 +230,7 @@ L0:
         ' Button5 is enabled only when every entry field is filled and TextBox14 does not exceed
         ' quantity times TextBox12. Example: quantity 2 and TextBox12 at 15,00 allow TextBox14 up
         ' to 30,00.
-        If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And _totalearti <= _totaleimpo Then
+        If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And IsNumeric(TextBox10.Text) And IsNumeric(TextBox12.Text) And IsNumeric(TextBox14.Text) And _totalearti <= _totaleimpo Then
             Button5.Enabled = True
         Else
             Button5.Enabled = False
@@ -244,7 +244,7 @@ L0:
         Dim _totalearti As Double = TextBox14.Text * 1
         Dim _totaleimpo As Double = TextBox12.Text * 1 * TextBox10.Text
 
-        If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And _totalearti <= _totaleimpo Then
+        If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And IsNumeric(TextBox10.Text) And IsNumeric(TextBox12.Text) And IsNumeric(TextBox14.Text) And _totalearti <= _totaleimpo Then
             Button5.Enabled = True
         Else
             Button5.Enabled = False
@@ -284,7 +284,7 @@ L0:
         If TextBox14.Text <> "" Then _totalearti = TextBox14.Text
         Dim _totaleimpo As Double = TextBox12.Text * 1 * TextBox10.Text
 
-        If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And _totalearti <= _totaleimpo Then
+        If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And IsNumeric(TextBox10.Text) And IsNumeric(TextBox12.Text) And IsNumeric(TextBox14.Text) And _totalearti <= _totaleimpo Then
             Button5.Enabled = True
         Else
             Button5.Enabled = False
@@ -321,7 +321,7 @@ L0:
         Dim _totalearti As Double = TextBox14.Text * 1
         Dim _totaleimpo As Double = TextBox12.Text * 1 * TextBox10.Text
 
-        If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And _totalearti <= _totaleimpo Then
+        If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And IsNumeric(TextBox10.Text) And IsNumeric(TextBox12.Text) And IsNumeric(TextBox14.Text) And _totalearti <= _totaleimpo Then
             Button5.Enabled = True
         Else
             Button5.Enabled = False
@@ -332,11 +332,9 @@ L0:
 
         On Error Resume Next
         Dim _totalearti As Double = TextBox14.Text
-        Dim _totaleimpo As Double = TextBox12.Text
+        Dim _totaleimpo As Double = TextBox12.Text * 1 * TextBox10.Text
 
-        ' This check compares TextBox14 with TextBox12 alone, without the quantity. It can
-        ' therefore disagree with the TextChanged handlers until another field changes.
-        If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And _totalearti <= _totaleimpo Then
+        If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And IsNumeric(TextBox10.Text) And IsNumeric(TextBox12.Text) And IsNumeric(TextBox14.Text) And _totalearti <= _totaleimpo Then
             Button5.Enabled = True
         Else
             Button5.Enabled = False
@@ -348,9 +346,9 @@ L0:
 
         On Error Resume Next
         Dim _totalearti As Double = TextBox14.Text
-        Dim _totaleimpo As Double = TextBox12.Text
+        Dim _totaleimpo As Double = TextBox12.Text * 1 * TextBox10.Text
 
-        If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And _totalearti <= _totaleimpo Then
+        If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And IsNumeric(TextBox10.Text) And IsNumeric(TextBox12.Text) And IsNumeric(TextBox14.Text) And _totalearti <= _totaleimpo Then
             Button5.Enabled = True
         Else
             Button5.Enabled = False
@@ -379,9 +377,10 @@ L0:
         ' choice, not on the grid.
         If Button3.Enabled = True And ComboBox4.Text <> "" Then Button6.Enabled = True Else Button6.Enabled = False
         'Abilita Pulsante Crea Ordine se Button3 è attivo e se Il Pagamento è stato selezionato
+        Dim righe As Integer = DataGridView1.Rows.Count()
         inserisciriga()
         ' aggiornatotali reads the last row of DataGridView1, so it has to follow inserisciriga.
-        aggiornatotali()
+        If DataGridView1.Rows.Count() > righe Then aggiornatotali()
 
     End Sub
 
@@ -425,7 +424,8 @@ L0:
         On Error GoTo L0
 
         'Inserisce Le Righe Nella Griglia dell'Ordine
-        DataGridView1.Rows.Add(1)
+        Dim nuovaRiga As Integer = -1
+        nuovaRiga = DataGridView1.Rows.Add(1)
 
         Dim ProvD As Object
         Dim strpart() As String = Split(TextBox12.Text, ",")
@@ -473,6 +473,7 @@ L0:
 
 L0:
         If Err.Number <> 0 Then
+            If nuovaRiga >= 0 Then DataGridView1.Rows.RemoveAt(nuovaRiga)
             MsgBox("Unexpected error" + Str(Err.Number) + " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim Path As String = Application.StartupPath & "\Error.log"
             Dim errstring(17) As String
