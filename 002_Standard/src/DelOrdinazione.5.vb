@@ -16,7 +16,7 @@ Partial Public Class DelOrdinazione
                 ' The rate text picks the row of DataGridView2: "Esente" is row 0, "4" row 1, "10"
                 ' row 2, "20" row 3. Any other text leaves indice at 0, so the "Esente" row is
                 ' changed.
-                Dim aliquota As String = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value.ToString
+                Dim aliquota As String = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(6).Value.ToString
                 If aliquota = "Esente" Then
                     indice = 0
                     indicetab = 0
@@ -31,16 +31,16 @@ Partial Public Class DelOrdinazione
                     indicetab = 20
                 End If
                 ' This must run before RemoveAt below, because after removal CurrentRow points at
-                ' a different line. Cells 4, 6 and 7 of the line are taken off cells 0, 2 and 3 of
+                ' a different line. Cells 5, 7 and 8 of the line are taken off cells 0, 2 and 3 of
                 ' its VAT row; cell 1 of that row is left as is.
-                DataGridView2.Rows(indice).Cells(0).Value = DataGridView2.Rows(indice).Cells(0).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(4).Value
-                DataGridView2.Rows(indice).Cells(2).Value = DataGridView2.Rows(indice).Cells(2).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(6).Value
-                DataGridView2.Rows(indice).Cells(3).Value = DataGridView2.Rows(indice).Cells(3).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value
+                DataGridView2.Rows(indice).Cells(0).Value = DataGridView2.Rows(indice).Cells(0).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value
+                DataGridView2.Rows(indice).Cells(2).Value = DataGridView2.Rows(indice).Cells(2).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value
+                DataGridView2.Rows(indice).Cells(3).Value = DataGridView2.Rows(indice).Cells(3).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(8).Value
 
-                ' The grand totals in DataGridView3 row 0 drop by the same cells 6 and 7 taken
+                ' The grand totals in DataGridView3 row 0 drop by the same cells 7 and 8 taken
                 ' from the VAT row.
-                DataGridView3.Rows(0).Cells(0).Value = DataGridView3.Rows(0).Cells(0).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(6).Value
-                DataGridView3.Rows(0).Cells(1).Value = DataGridView3.Rows(0).Cells(1).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value
+                DataGridView3.Rows(0).Cells(0).Value = DataGridView3.Rows(0).Cells(0).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value
+                DataGridView3.Rows(0).Cells(1).Value = DataGridView3.Rows(0).Cells(1).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(8).Value
 
                 DataGridView1.Rows.RemoveAt(DataGridView1.CurrentRow.Index)
                 'Aggiorno i totali
@@ -184,6 +184,8 @@ L0:
         If objConnection.State = ConnectionState.Open Then objConnection.Close()
 L0:
         If Err.Number <> 0 Then
+            If objDataReader IsNot Nothing Then objDataReader.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             'Print error message
             MsgBox("Unexpected error" & Str(Err.Number) _
                    & " in Form " & Me.Name.ToString() & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
@@ -297,8 +299,8 @@ L0:
         End If
     End Sub
     Private Sub TextBox15_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBox15.MouseClick
-        If TextBox12.Text = "0,00" Then
-            TextBox12.Text = ""
+        If TextBox15.Text = "0,00" Then
+            TextBox15.Text = ""
         End If
     End Sub
     Private Sub TextBox16_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox16.KeyPress
@@ -307,8 +309,8 @@ L0:
         End If
     End Sub
     Private Sub TextBox16_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBox16.MouseClick
-        If TextBox12.Text = "0,00" Then
-            TextBox12.Text = ""
+        If TextBox16.Text = "0,00" Then
+            TextBox16.Text = ""
         End If
     End Sub
     Private Sub TextBox17_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox17.KeyPress
@@ -317,8 +319,8 @@ L0:
         End If
     End Sub
     Private Sub TextBox17_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBox17.MouseClick
-        If TextBox12.Text = "0,00" Then
-            TextBox12.Text = ""
+        If TextBox17.Text = "0,00" Then
+            TextBox17.Text = ""
         End If
     End Sub
     Private Sub ComboBox1_KeyPress1(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles ComboBox1.KeyPress
@@ -333,7 +335,7 @@ L0:
             ComboBox7.Enabled = False
             ComboBox7.Text = ""
             cancellafattura()
-        ElseIf ComboBox1.Text = "Nessun ordinazione emesso" Then
+        ElseIf ComboBox1.Text = "Nessuna ordinazione emessa" Then
             ComboBox9.Enabled = False
             ComboBox7.Enabled = False
             ComboBox8.Enabled = False
