@@ -187,6 +187,11 @@ Partial Public Class DelOrdinazione
 
 ' This is reached only through On Error, because Exit Sub comes first.
 errore: If Err.Number Then
+            If rs IsNot Nothing AndAlso Not rs.IsClosed Then rs.Close() 'chiudo il datareader
+            If objDR IsNot Nothing AndAlso Not objDR.IsClosed Then objDR.Close() 'chiudo il datareader
+            If objConnection.State = ConnectionState.Open Then
+                objConnection.Close() 'chiudo la connessione
+            End If
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim sLog As String
             sLog = Application.StartupPath & "\Error.log"
