@@ -65,6 +65,8 @@ errhand:
             ' dated day/month/year.
             System.IO.File.AppendAllText(Application.StartupPath + "\Error.log", DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - " & "Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & (Me.Name.ToString) & " - Descrizione Tecnica: " & Err.Description & Chr(13) & Chr(10))
         End If
+        If dr IsNot Nothing AndAlso Not dr.IsClosed Then dr.Close()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
 
     End Sub
 
@@ -164,10 +166,11 @@ errhand:
         Else
             Button6.Enabled = False
         End If
+        Dim righe As Integer = DataGridView1.Rows.Count
         inserisciriga()
         ' Must run after inserisciriga, because it reads the row just added as the last row of
         ' DataGridView1.
-        aggiornatotali()
+        If DataGridView1.Rows.Count > righe Then aggiornatotali()
     End Sub
 
     Private Sub aggiornatotali()
@@ -203,6 +206,7 @@ errhand:
 
     End Sub
     Private Sub inserisciriga()
+        Dim righe As Integer = DataGridView1.Rows.Count
         On Error GoTo errhand
 
         ' One row is added, and every following step addresses it as the last row.
@@ -255,6 +259,7 @@ errhand:
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & (Me.Name.ToString) & "" & Chr(13) + Chr(10) & "Contattare il Fornitore del Software per segnalare l'errore.")
             System.IO.File.AppendAllText(Application.StartupPath + "\Error.log", DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - " & "Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & (Me.Name.ToString) & " - Descrizione Tecnica: " & Err.Description & Chr(13) & Chr(10))
         End If
+        If DataGridView1.Rows.Count > righe Then DataGridView1.Rows.RemoveAt(DataGridView1.Rows.Count - 1)
     End Sub
 
     ''' <summary>
@@ -281,7 +286,7 @@ errhand:
 
                 i = 0
 
-                tester = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value.ToString
+                tester = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(6).Value.ToString
 
                 ' Text that matches none of the cases leaves rigaart at 0, the Esente row.
                 Select Case tester
@@ -300,11 +305,11 @@ errhand:
                 End Select
 
                 'svuotamento delle caselle del data grid view
-                DataGridView2.Rows(rigaart).Cells(0).Value = DataGridView2.Rows(rigaart).Cells(0).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(4).Value
-                DataGridView2.Rows(rigaart).Cells(2).Value = DataGridView2.Rows(rigaart).Cells(2).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(6).Value
-                DataGridView2.Rows(rigaart).Cells(3).Value = DataGridView2.Rows(rigaart).Cells(3).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value
-                DataGridView3.Rows(0).Cells(0).Value = DataGridView3.Rows(0).Cells(0).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(6).Value
-                DataGridView3.Rows(0).Cells(1).Value = DataGridView3.Rows(0).Cells(1).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value
+                DataGridView2.Rows(rigaart).Cells(0).Value = DataGridView2.Rows(rigaart).Cells(0).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value
+                DataGridView2.Rows(rigaart).Cells(2).Value = DataGridView2.Rows(rigaart).Cells(2).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value
+                DataGridView2.Rows(rigaart).Cells(3).Value = DataGridView2.Rows(rigaart).Cells(3).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(8).Value
+                DataGridView3.Rows(0).Cells(0).Value = DataGridView3.Rows(0).Cells(0).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value
+                DataGridView3.Rows(0).Cells(1).Value = DataGridView3.Rows(0).Cells(1).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(8).Value
                 DataGridView1.Rows.RemoveAt(DataGridView1.CurrentRow.Index)
                 ' With no lines left, every total is reset to "0,00" and Button6 is disabled, so
                 ' no order can be confirmed empty.
