@@ -123,7 +123,7 @@ ers:
         End If
         ' The ordinals read below (1 to 31) depend on the column order of Anagrafica, since SELECT
         ' * returns columns in table order.
-        strSQL = "SELECT * FROM Anagrafica WHERE ID=" & CLIENTE(ComboBox1.SelectedIndex) & ""
+        strSQL = "SELECT * FROM Anagrafica WHERE ID=" & CLIENTE(ComboBox8.SelectedIndex) & ""
         objCommand = New OleDbCommand(strSQL, objConnection)
         myData = objCommand.ExecuteReader
         myData.Read()
@@ -137,7 +137,7 @@ ers:
         TextBox18.Text = myData(11).ToString
         TextBox8.Text = myData(17).ToString
         TextBox9.Text = myData(4).ToString
-        TextBox6.Text = CLIENTE(ComboBox1.SelectedIndex)
+        TextBox6.Text = CLIENTE(ComboBox8.SelectedIndex)
         TextBox22.Text = myData(31).ToString
         myData.Close()
         strSQL = "SELECT ID FROM Preventivi WHERE (Numero=? AND Anno=?)"
@@ -190,6 +190,8 @@ ers:
 
 ers:
         If Err.Number Then
+            If Not myData Is Nothing AndAlso Not myData.IsClosed Then myData.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" + Str(Err.Number) + " in Form " & Me.Name.ToString + vbCrLf + "Contattare il Fornitore del Software per segnalare l'errore.")
             File.AppendAllText(Application.StartupPath + "\Error.log", DateTime.Now.Day.ToString + "/" + DateTime.Now.Month.ToString + "/" + DateTime.Now.Year.ToString + " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
             Exit Sub
