@@ -58,7 +58,9 @@ Partial Public Class DelPreventivo
         ' When the logo file exists, the header goes below the logo in small type. Without it, the
         ' header is drawn larger from the top.
         If IO.File.Exists(PathLogo) = True Then
-            e.Graphics.DrawImage(Image.FromFile(PathLogo), 40, 10, 200, 100)
+            Dim LogoImg As Image = Image.FromFile(PathLogo)
+            e.Graphics.DrawImage(LogoImg, 40, 10, 200, 100)
+            LogoImg.Dispose()
             Als = Reader(1).ToString
             e.Graphics.DrawString(Als, MyFont3, Brushes.Black, 40, 111)
             Als = Reader(2).ToString & "   N° " & Reader(3).ToString
@@ -232,7 +234,7 @@ Partial Public Class DelPreventivo
                     ' With no comma, IndexOf returns -1 and only the first character is kept, and
                     ' that sets the alignment width.
                     If UBound(Split(iva0, ",")) = 1 Then
-                        If TIVA0ST.LastIndexOf(",") = TIVA0ST.Length - 2 Then
+                        If iva0.ToString.LastIndexOf(",") = iva0.ToString.Length - 2 Then
                             Contatore = 10 : Als = "0"
                         ElseIf TIVA0ST.LastIndexOf(",") = TIVA0ST.Length - 1 Then
                             Contatore = 20 : Als = "00"
@@ -254,7 +256,7 @@ Partial Public Class DelPreventivo
 
                     TIVA2St = iva13.ToString.Substring(0, iva13.ToString.IndexOf(",") + 2)
                     If UBound(Split(iva13, ",")) = 1 Then
-                        If TIVA2St.LastIndexOf(",") = TIVA2St.Length - 2 Then
+                        If iva13.ToString.LastIndexOf(",") = iva13.ToString.Length - 2 Then
                             Contatore = 10 : Als = "0"
                         ElseIf TIVA2St.LastIndexOf(",") = TIVA2St.Length - 1 Then
                             Contatore = 20 : Als = "00"
@@ -277,7 +279,7 @@ Partial Public Class DelPreventivo
                     ' / 100 * 22 = 198. TIVA3S and TIVA4S follow the same rule.
                     TIVA2St = TIVA2S.ToString.Substring(0, TIVA2S.ToString.IndexOf(",") + 2)
                     If UBound(Split(TIVA2S, ",")) = 1 Then
-                        If TIVA2St.LastIndexOf(",") = TIVA2St.Length - 2 Then
+                        If TIVA2S.ToString.LastIndexOf(",") = TIVA2S.ToString.Length - 2 Then
                             Contatore = 10 : Als = "0"
                         ElseIf TIVA2St.LastIndexOf(",") = TIVA2St.Length - 1 Then
                             Contatore = 20 : Als = "00"
@@ -292,7 +294,7 @@ Partial Public Class DelPreventivo
 
                     TIVA3ST = iva82.ToString.Substring(0, iva82.ToString.IndexOf(",") + 2)
                     If UBound(Split(iva82, ",")) = 1 Then
-                        If TIVA3ST.LastIndexOf(",") = TIVA3ST.Length - 2 Then
+                        If iva82.ToString.LastIndexOf(",") = iva82.ToString.Length - 2 Then
                             Contatore = 10 : Als = "0"
                         ElseIf TIVA3ST.LastIndexOf(",") = TIVA3ST.Length - 1 Then
                             Contatore = 20 : Als = "00"
@@ -312,7 +314,7 @@ Partial Public Class DelPreventivo
                     TIVA3S = Math.Round(TIVA3S, 2, MidpointRounding.AwayFromZero)
                     TIVA3ST = TIVA3S.ToString.Substring(0, TIVA3S.ToString.IndexOf(",") + 2)
                     If UBound(Split(TIVA3S, ",")) = 1 Then
-                        If TIVA3ST.LastIndexOf(",") = TIVA3ST.Length - 2 Then
+                        If TIVA3S.ToString.LastIndexOf(",") = TIVA3S.ToString.Length - 2 Then
                             Contatore = 10 : Als = "0"
                         ElseIf TIVA3ST.LastIndexOf(",") = TIVA3ST.Length - 1 Then
                             Contatore = 20 : Als = "00"
@@ -327,7 +329,7 @@ Partial Public Class DelPreventivo
 
                     TIVA4ST = iva4982.ToString.Substring(0, iva4982.ToString.IndexOf(",") + 2)
                     If UBound(Split(TIVA4ST, ",")) = 1 Then
-                        If TIVA4ST.LastIndexOf(",") = TIVA4ST.Length - 2 Then
+                        If iva4982.ToString.LastIndexOf(",") = iva4982.ToString.Length - 2 Then
                             Contatore = 10 : Als = "0"
                         ElseIf TIVA4ST.LastIndexOf(",") = TIVA4ST.Length - 1 Then
                             Contatore = 20 : Als = "00"
@@ -347,7 +349,7 @@ Partial Public Class DelPreventivo
                     TIVA4S = Math.Round(TIVA4S, 2, MidpointRounding.AwayFromZero)
                     TIVA4ST = TIVA4S.ToString.Substring(0, TIVA4S.ToString.IndexOf(",") + 2)
                     If UBound(Split(TIVA4S, ",")) = 1 Then
-                        If TIVA4ST.LastIndexOf(",") = TIVA4ST.Length - 2 Then
+                        If TIVA4S.ToString.LastIndexOf(",") = TIVA4S.ToString.Length - 2 Then
                             Contatore = 10 : Als = "0"
                         ElseIf TIVA4ST.LastIndexOf(",") = TIVA4ST.Length - 1 Then
                             Contatore = 20 : Als = "00"
@@ -366,7 +368,7 @@ Partial Public Class DelPreventivo
             TOTFATT1 = TOTFI1 + TOTFI2 + TOTFI3 + TOTFI4
             TotNoCassaS = TOTFATT1.ToString.Substring(0, TOTFATT1.ToString.IndexOf(",") + 2)
             If UBound(Split(TOTFATT1, ",")) = 1 Then
-                If TotNoCassaS.LastIndexOf(",") = TotNoCassaS.Length - 2 Then
+                If TOTFATT1.ToString.LastIndexOf(",") = TOTFATT1.ToString.Length - 2 Then
                     Contatore = 10 : Als = "0"
                 ElseIf TotNoCassaS.LastIndexOf(",") = TotNoCassaS.Length - 1 Then
                     Contatore = 20 : Als = "00"
@@ -386,7 +388,7 @@ Partial Public Class DelPreventivo
             TOIMP = iva0 + iva13 + iva82 + iva4982
             TOTCASSAS = TOIMP.ToString.Substring(0, TOIMP.ToString.IndexOf(",") + 2)
             If UBound(Split(TOIMP, ",")) = 1 Then
-                If TOTCASSAS.LastIndexOf(",") = TOTCASSAS.Length - 2 Then
+                If TOIMP.ToString.LastIndexOf(",") = TOIMP.ToString.Length - 2 Then
                     Contatore = 10 : Als = "0"
                 ElseIf TOTCASSAS.LastIndexOf(",") = TOTCASSAS.Length - 1 Then
                     Contatore = 20 : Als = "00"
@@ -404,9 +406,9 @@ Partial Public Class DelPreventivo
             ' TOTDA is the taxable total less the cell 7 totals, plus the amounts in TextBox15,
             ' TextBox16 and TextBox17. The "* 1" forces the text to a number, so an empty or
             ' non-numeric box raises an error that jumps to Stamp.
-            TIVA1ST = TOTDA.ToString.Substring(0, TIVA1ST.ToString.IndexOf(",") + 2)
+            TIVA1ST = TOTDA.ToString.Substring(0, TOTDA.ToString.IndexOf(",") + 2)
             If UBound(Split(TOTDA, ",")) = 1 Then
-                If TIVA1ST.LastIndexOf(",") = TIVA1ST.Length - 2 Then
+                If TOTDA.ToString.LastIndexOf(",") = TOTDA.ToString.Length - 2 Then
                     Contatore = 10 : Als = "0"
                 ElseIf TIVA1ST.LastIndexOf(",") = TIVA1ST.Length - 1 Then
                     Contatore = 20 : Als = "00"
@@ -425,7 +427,7 @@ Partial Public Class DelPreventivo
             Dim TOTTOTIVA As Double = TIVA1S + TIVA2S + TIVA3S + TIVA4S
             TOTCASSAS = TOTTOTIVA.ToString.Substring(0, TOTTOTIVA.ToString.IndexOf(",") + 2)
             If UBound(Split(TOTTOTIVA, ",")) = 1 Then
-                If TOTCASSAS.LastIndexOf(",") = TOTCASSAS.Length - 2 Then
+                If TOTTOTIVA.ToString.LastIndexOf(",") = TOTTOTIVA.ToString.Length - 2 Then
                     Contatore = 10 : Als = "0"
                 ElseIf TOTCASSAS.LastIndexOf(",") = TOTCASSAS.Length - 1 Then
                     Contatore = 20 : Als = "00"
@@ -513,8 +515,8 @@ Partial Public Class DelPreventivo
             NumPagParziale = 1
             NumeroRighe = DataGridView1.Rows.Count
             ' The 0.01 keeps an exact multiple of 20 from adding an empty page: 40 rows give
-            ' Int(2.99) = 2 pages and 41 rows give Int(3.04) = 3. An empty grid gives 0.
-            NumPagine = Int(1 + (DataGridView1.Rows.Count / 20 - 0.01))
+            ' Int(2.99) = 2 pages and 41 rows give Int(3.04) = 3. An empty grid still gets 1 page.
+            NumPagine = Math.Max(1, Int(1 + (DataGridView1.Rows.Count / 20 - 0.01)))
             RIGHEfatte = 0
         Else
             e.HasMorePages = True
@@ -525,19 +527,28 @@ Partial Public Class DelPreventivo
         End If
 
         ' The connection is opened at the start of each page if it is closed, and it is closed
-        ' here. A page that ends in an error leaves it open, and the next call uses it as it is.
+        ' here. A page that ends in an error has it closed at Stamp.
         If objConnection.State = ConnectionState.Open Then
             objConnection.Close()
         End If
 Stamp:
         ' This label is reached both after a normal page and after an error. Only a non-zero
         ' Err.Number shows the message and appends a line to Error.log in the application folder.
+        If Reader IsNot Nothing AndAlso Not Reader.IsClosed Then Reader.Close()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
         If Err.Number Then
+            STARTC = 0
+            ENDC = 0
+            NumPagParziale = 1
+            NumeroRighe = DataGridView1.Rows.Count
+            NumPagine = Math.Max(1, Int(1 + (DataGridView1.Rows.Count / 20 - 0.01)))
+            RIGHEfatte = 0
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.", MsgBoxStyle.OkOnly)
             File.AppendAllText(Windows.Forms.Application.StartupPath & "\Error.log", CStr(Date.Now.Day) & "/" & CStr(Date.Now.Month) & "/" & CStr(Date.Now.Year) & " Ora:" & CStr(Date.Now.Hour) & ":" & CStr(Date.Now.Minute) & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbNewLine)
 
         Else
         End If
+        MyFont.Dispose() : MyFont1D.Dispose() : MyFont1G.Dispose() : MyFont13.Dispose() : MyFont2.Dispose() : MyFont3.Dispose()
     End Sub
 
 End Class
