@@ -50,6 +50,9 @@ Partial Public Class DelPreventivo
 ' is appended to Error.log beside the executable.
 ErrorHandler:
         If Err.Number <> 0 Then
+            If Not objReader Is Nothing AndAlso Not objReader.IsClosed Then objReader.Close()
+            If Not objReader1 Is Nothing AndAlso Not objReader1.IsClosed Then objReader1.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             ReDim messaggio(4)
             messaggio(0) = "Unexpected error"
             messaggio(1) = Str$(Err.Number)
@@ -165,8 +168,9 @@ ErrorHandler:
         End If
 
         ' The order matters: aggiornatotali reads the row that inserisciriga has just added.
+        Dim righe As Integer = DataGridView1.Rows.Count
         inserisciriga()
-        aggiornatotali()
+        If DataGridView1.Rows.Count > righe Then aggiornatotali()
     End Sub
 
 
@@ -212,6 +216,7 @@ ErrorHandler:
         Dim penny As Object
         Dim val1 As Double
         Dim messaggio() As String
+        Dim righeprima As Integer = DataGridView1.Rows.Count
 
         DataGridView1.Rows.Add(1)
         ' A price with exactly one comma is kept as typed. Otherwise ",00" is appended, so "12"
@@ -256,6 +261,7 @@ ErrorHandler:
         Exit Sub
 ErrorHandler:
         If Err.Number <> 0 Then
+            If DataGridView1.Rows.Count > righeprima Then DataGridView1.Rows.RemoveAt(DataGridView1.Rows.Count - 1)
             ReDim messaggio(4)
             messaggio(0) = "Unexpected error"
             messaggio(1) = Str$(Err.Number)
@@ -391,8 +397,16 @@ ErrorHandler:
     End Sub
     Private Sub controlloartiva()
         Dim righe As Integer
-        ' The first row with rate "0" shows the extra fields and stops the loop. With no rows the
-        ' loop never runs, and ARTIVA and the visibility keep their earlier state.
+        ' The first row with rate "0" shows the extra fields and stops the loop. With no rows
+        ' ARTIVA and the fields are reset as if no row had rate "0".
+        If DataGridView1.RowCount = 0 Then
+            ARTIVA = 0
+            ComboBox6.Enabled = True
+            ComboBox6.Visible = False
+            TextBox13.Visible = False
+            Label17.Visible = False
+            Label18.Visible = False
+        End If
         For righe = 0 To DataGridView1.RowCount - 1
 
             ' The cell may hold the integer 0 set by inserisciriga. The late-bound comparison
