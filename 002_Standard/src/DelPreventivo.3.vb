@@ -99,6 +99,7 @@ Partial Public Class DelPreventivo
 ' logged.
 errHandler:
         If Err.Number Then
+            If objConnection IsNot Nothing AndAlso objConnection.State = 1 Then objConnection.Close()
 
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim path As String = Application.StartupPath & "\Error.log"
@@ -167,6 +168,7 @@ errHandler:
 ' logged.
 errHandler:
         If Err.Number Then
+            If objConnection IsNot Nothing AndAlso objConnection.State = 1 Then objConnection.Close()
 
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim path As String = Application.StartupPath & "\Error.log"
@@ -392,8 +394,9 @@ errHandler:
         End If
         ' inserisciriga must run before aggiornatotali, because aggiornatotali reads only the last
         ' row of DataGridView1 as the line just added.
+        Dim righe As Integer = DataGridView1.Rows.Count
         inserisciriga()
-        aggiornatotali()
+        If DataGridView1.Rows.Count > righe Then aggiornatotali()
     End Sub
 
 
@@ -440,6 +443,7 @@ errHandler:
     End Sub
     Private Sub inserisciriga()
         On Error GoTo errHandler: 'se va in errore salta alla riga con etichetta errHAndler:
+        Dim righeprima As Integer = DataGridView1.Rows.Count
         DataGridView1.Rows.Add(1)
 
         Dim V() As String = Split(TextBox12.Text, ",", , CompareMethod.Binary)
@@ -495,6 +499,7 @@ errHandler:
 ' logged.
 errHandler:
         If Err.Number Then
+            If DataGridView1.Rows.Count > righeprima Then DataGridView1.Rows.RemoveAt(DataGridView1.Rows.Count - 1)
 
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim path As String = Application.StartupPath & "\Error.log"
