@@ -162,6 +162,8 @@ Errore:
 
         If Err.Number <> Nothing Then
 Errore:
+            If objDataReader IsNot Nothing AndAlso Not objDataReader.IsClosed Then objDataReader.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim pathfilelog As String = Application.StartupPath & "\Error.log"
             File.AppendAllText(pathfilelog, DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
@@ -384,10 +386,10 @@ Errore:
 
     Private Sub TextBox15_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBox15.MouseClick
 
-        ' Clears the "0,00" placeholder in TextBox12 so a value can be typed.
-        If Me.TextBox12.Text = "0,00" Then
+        ' Clears the "0,00" placeholder in TextBox15 so a value can be typed.
+        If Me.TextBox15.Text = "0,00" Then
 
-            Me.TextBox12.Text = ""
+            Me.TextBox15.Text = ""
 
         End If
 
@@ -401,9 +403,9 @@ Errore:
 
     Private Sub TextBox16_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBox16.MouseClick
 
-        If Me.TextBox12.Text = "0,00" Then
+        If Me.TextBox16.Text = "0,00" Then
 
-            Me.TextBox12.Text = ""
+            Me.TextBox16.Text = ""
 
         End If
 
@@ -416,9 +418,9 @@ Errore:
 
     Private Sub TextBox17_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBox17.MouseClick
 
-        If Me.TextBox12.Text = "0,00" Then
+        If Me.TextBox17.Text = "0,00" Then
 
-            Me.TextBox12.Text = ""
+            Me.TextBox17.Text = ""
 
         End If
     End Sub
