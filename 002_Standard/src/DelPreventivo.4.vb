@@ -35,7 +35,7 @@ Partial Public Class DelPreventivo
 
                 Dim x As Integer = 0
                 Dim y As Integer
-                Select Case DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value.ToString
+                Select Case DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(6).Value.ToString
                     Case "Esente"
                         x = 0
                         k = 0
@@ -51,12 +51,12 @@ Partial Public Class DelPreventivo
                 End Select
                 ' Columns 4, 6 and 7 of the row are subtracted from the matching summary row.
                 ' Columns 6 and 7 are also subtracted from the grand totals in DataGridView3.
-                DataGridView2.Rows(x).Cells(0).Value = DataGridView2.Rows(x).Cells(0).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(4).Value
-                DataGridView2.Rows(x).Cells(2).Value = DataGridView2.Rows(x).Cells(2).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(6).Value
-                DataGridView2.Rows(x).Cells(3).Value = DataGridView2.Rows(x).Cells(3).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value
+                DataGridView2.Rows(x).Cells(0).Value = DataGridView2.Rows(x).Cells(0).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value
+                DataGridView2.Rows(x).Cells(2).Value = DataGridView2.Rows(x).Cells(2).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value
+                DataGridView2.Rows(x).Cells(3).Value = DataGridView2.Rows(x).Cells(3).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(8).Value
 
-                DataGridView3.Rows(0).Cells(0).Value = DataGridView3.Rows(0).Cells(0).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(6).Value
-                DataGridView3.Rows(0).Cells(1).Value = DataGridView3.Rows(0).Cells(1).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value
+                DataGridView3.Rows(0).Cells(0).Value = DataGridView3.Rows(0).Cells(0).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value
+                DataGridView3.Rows(0).Cells(1).Value = DataGridView3.Rows(0).Cells(1).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(8).Value
 
                 ' The row is removed only after the subtractions, because they read its values
                 ' from the current row.
@@ -95,10 +95,18 @@ ERRHND:
     End Sub
     ''' <summary>
     ''' Sets ARTIVA to 1 and shows the extra VAT controls when any row has "0" in column 6. The loop
-    ''' stops at the first such row, so later rows cannot reset the state. With an empty grid the
-    ''' loop does not run and the previous state is kept.
+    ''' stops at the first such row, so later rows cannot reset the state. With an empty grid ARTIVA
+    ''' and the controls are reset as if no row had "0".
     ''' </summary>
     Private Sub controlloartiva()
+        If DataGridView1.RowCount = 0 Then
+            ARTIVA = 0
+            ComboBox6.Enabled = True
+            ComboBox6.Visible = False
+            TextBox13.Visible = False
+            Label17.Visible = False
+            Label18.Visible = False
+        End If
         For I = 0 To DataGridView1.RowCount - 1
             If DataGridView1.Rows(I).Cells(6).Value = "0" Then
 
@@ -221,6 +229,12 @@ ERRHND:
         End If
         Exit Sub
 ERRHND:
+        If objDataReader IsNot Nothing AndAlso Not objDataReader.IsClosed Then
+            objDataReader.Close()
+        End If
+        If objConnection.State = ConnectionState.Open Then
+            objConnection.Close()
+        End If
         If Err.Number <> 0 Then
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbNewLine & "Contattare il Fornitore del Software per segnalare l'errore.")
             File.AppendAllText(System.Windows.Forms.Application.StartupPath & "\Error.log", DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Erl() & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description() & vbNewLine)
@@ -372,8 +386,8 @@ ERRHND:
     End Sub
 
     Private Sub TextBox15_MouseClick(sender As Object, e As MouseEventArgs) Handles TextBox15.MouseClick
-        If TextBox12.Text = "0,00" Then
-            TextBox12.Text = ""
+        If TextBox15.Text = "0,00" Then
+            TextBox15.Text = ""
         End If
     End Sub
     Private Sub TextBox16_KeyPress(sender As Object, e As KeyPressEventArgs) Handles TextBox16.KeyPress
@@ -383,8 +397,8 @@ ERRHND:
     End Sub
 
     Private Sub TextBox16_MouseClick(sender As Object, e As MouseEventArgs) Handles TextBox16.MouseClick
-        If TextBox12.Text = "0,00" Then
-            TextBox12.Text = ""
+        If TextBox16.Text = "0,00" Then
+            TextBox16.Text = ""
         End If
     End Sub
     Private Sub TextBox17_KeyPress(sender As Object, e As KeyPressEventArgs) Handles TextBox17.KeyPress
@@ -394,8 +408,8 @@ ERRHND:
     End Sub
 
     Private Sub TextBox17_MouseClick(sender As Object, e As MouseEventArgs) Handles TextBox17.MouseClick
-        If TextBox12.Text = "0,00" Then
-            TextBox12.Text = ""
+        If TextBox17.Text = "0,00" Then
+            TextBox17.Text = ""
         End If
     End Sub
 
@@ -478,6 +492,8 @@ ERRHND:
         Exit Sub
 ERRHND:
         If Err.Number <> 0 Then
+            If objDataReader2 IsNot Nothing AndAlso Not objDataReader2.IsClosed Then objDataReader2.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbNewLine & "Contattare il Fornitore del Software per segnalare l'errore.")
             File.AppendAllText(System.Windows.Forms.Application.StartupPath & "\Error.log", DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Erl() & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description() & vbNewLine)
         End If
