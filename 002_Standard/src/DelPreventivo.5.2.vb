@@ -74,6 +74,9 @@ Partial Public Class DelPreventivo
 ' Successful runs also pass through here, so Err.Number = 0 is what tells them apart.
 errore_riempimesi:
         If Err.Number <> 0 Then
+            If Not reader Is Nothing AndAlso Not reader.IsClosed Then reader.Close()
+            If Not reader2 Is Nothing AndAlso Not reader2.IsClosed Then reader2.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             File.AppendAllText(Application.StartupPath & "\Error.log", Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
         End If
@@ -144,6 +147,9 @@ errore_riempimesi:
 
 errore_riempinumeri:
         If Err.Number <> 0 Then
+            If Not reader Is Nothing AndAlso Not reader.IsClosed Then reader.Close()
+            If Not reader2 Is Nothing AndAlso Not reader2.IsClosed Then reader2.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             File.AppendAllText(Application.StartupPath & "\Error.log", Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
         End If
@@ -229,6 +235,9 @@ errore_riempinumeri:
             DataGridView2.Rows(3).Cells(1).Value = FIVA4 & "%"
 
             riempiiva(FIVA1, FIVA2, FIVA3, FIVA4)
+        Finally
+            If Not readerIVA Is Nothing AndAlso Not readerIVA.IsClosed Then readerIVA.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
         End Try
 
     End Sub
