@@ -215,6 +215,9 @@ ERR_RiempiCliente:
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             System.IO.File.AppendAllText(Application.StartupPath & "\Error.log", DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbNewLine)
         End If
+        If objConnection.State <> ConnectionState.Closed Then
+            objConnection.Close()
+        End If
     End Sub
 
     ''' <summary>
@@ -254,9 +257,8 @@ ERR_RiempiCliente:
         rread1.Read()
         numrighe = rread1.Item(0)
         ' Rows are sized from the count, and the loop below reads exactly that many records. A
-        ' quote with no lines makes Add raise, and the handler runs before the total grids get
-        ' rows.
-        DataGridView1.Rows.Add(numrighe)
+        ' quote with no lines adds no item rows.
+        If numrighe > 0 Then DataGridView1.Rows.Add(numrighe)
         DataGridView2.Rows.Add(4)
         DataGridView3.Rows.Add(1)
         rread1.Close()
@@ -301,8 +303,8 @@ ERR_RiempiCliente:
             End If
             DataGridView1.Rows(x).Cells(7).Value = rread.Item(7)
             Valore1 = (rread.Item(4) * rread.Item(5)) - rread.Item(7) + ((rread.Item(4) * rread.Item(5)) - rread.Item(7)) * rread.Item(6)
-            ' Int truncates, so a discount below 1, such as 0.50, takes the Else branch.
-            If Not Int(DataGridView1.Rows(x).Cells(7).Value) = 0 Then
+            ' Only a line with no discount takes the Else branch.
+            If Not DataGridView1.Rows(x).Cells(7).Value = 0 Then
                 Valore2 = Valore3
                 Valore4 = DataGridView1.Rows(x).Cells(7).Value
                 Valore5 = DataGridView1.Rows(x).Cells(1).Value
