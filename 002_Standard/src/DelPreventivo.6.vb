@@ -61,7 +61,7 @@ Partial Public Class DelPreventivo
 
         ' One grid row per stored line. The loop below reads exactly this many records, so both
         ' queries must use the same filter.
-        DataGridView1.Rows.Add(numrighe)
+        If numrighe > 0 Then DataGridView1.Rows.Add(numrighe)
         myReader.Close()
 
         strSelect = "SELECT * FROM ContenutoPreventivo WHERE Fattura=" & idfatt & ""
@@ -111,7 +111,7 @@ Partial Public Class DelPreventivo
             totfattura = ((myReader3(4) * myReader3(5)) - myReader3(7)) + ((myReader3(4) * myReader3(5)) - myReader3(7)) * myReader3(6) 'Netto
 
             'NUOVO CALCOLO -  IVA COMPRESA
-            If Int(DataGridView1.Rows(riga).Cells(7).Value) <> 0 Then
+            If DataGridView1.Rows(riga).Cells(7).Value <> 0 Then
 
                 Dim prezzounitario As Double = iva
                 Dim scontopercAGG As Double = DataGridView1.Rows(riga).Cells(7).Value
@@ -136,7 +136,6 @@ Partial Public Class DelPreventivo
                 Dim perc As Integer = scontoperc * 100
                 ' Without a fixed discount, the VAT-inclusive unit price is rounded first and then
                 ' multiplied by quantity. At 22, a price of 10 gives 12,2, and qty 2 gives 24,4.
-                ' Int truncates, so a discount below 1 also lands here and is subtracted per unit.
                 DataGridView1.Rows(riga).Cells(8).Value = Math.Round((iva + iva * (perc / 100)) - DataGridView1.Rows(riga).Cells(7).Value, 2, MidpointRounding.AwayFromZero) * DataGridView1.Rows(riga).Cells(1).Value
 
             End If
@@ -191,6 +190,11 @@ sfuori:
         Exit Sub
 
 ErrorHandler:
+
+        If myReader6 IsNot Nothing Then myReader6.Close()
+        If myReader IsNot Nothing Then myReader.Close()
+        If myReader3 IsNot Nothing Then myReader3.Close()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
 
         MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
 
@@ -410,6 +414,10 @@ slascia:
         Exit Sub
 
 ErrorHandler:
+
+        If myReader7 IsNot Nothing Then myReader7.Close()
+        If myReader2 IsNot Nothing Then myReader2.Close()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
 
         MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
 
