@@ -213,6 +213,9 @@ ERRORE:
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf & _
                 "Contattare il Fornitore del Software per segnalare l'errore.")
             File.AppendAllText(Application.StartupPath & "\Error.log", Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
+            If Not (dr Is Nothing) AndAlso Not dr.IsClosed Then dr.Close()
+            If Not (dr1 Is Nothing) AndAlso Not dr1.IsClosed Then dr1.Close()
+            If Not (objConnection Is Nothing) AndAlso objConnection.State = ConnectionState.Open Then objConnection.Close()
             Err.Clear()
             Exit Sub
         Else
