@@ -22,6 +22,9 @@ Partial Public Class DelRicevutaFiscale
     Friend WithEvents TextBox8 As System.Windows.Forms.TextBox
 
     Private Sub Button7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button7.Click
+        If PrintPreviewDialog1 IsNot Nothing Then
+            PrintPreviewDialog1.Dispose()
+        End If
         ' This layout counts each grid row as one printed line, 20 per page.
         If TextBox11.MaxLength = 36 Then
             If DataGridView1.Rows.Count = 0 Then
