@@ -29,8 +29,8 @@ Partial Class DelRicevutaFiscale
         ' it.
         e.Graphics.DrawImage(ArcImg.PictureBox1.Image, 0, 0, 800, 1200)
 
-        ' From here any error jumps to Chiudi1, past the page bookkeeping and the connection
-        ' close.
+        ' From here any error jumps to Chiudi1, past the page bookkeeping; Chiudi1 closes the
+        ' reader and the connection and resets the page counters.
         On Error GoTo Chiudi1
         Dim M_Query As String = "Select * FROM DatiFatture"
         Dim MyCommand As New OleDb.OleDbCommand(M_Query, objConnection)
@@ -45,7 +45,9 @@ Partial Class DelRicevutaFiscale
         If System.IO.File.Exists(ThisImage) Then
             ' The logo fills y 10 to 110, so the shop data goes below it in a smaller font.
             ' Without a logo the larger bold lines start at y 20.
-            e.Graphics.DrawImage(Image.FromFile(ThisImage), 40, 10, 200, 100)
+            Dim LogoImg As Image = Image.FromFile(ThisImage)
+            e.Graphics.DrawImage(LogoImg, 40, 10, 200, 100)
+            LogoImg.Dispose()
             Appoggio = MyDataReader.Item(1).ToString
             e.Graphics.DrawString(Appoggio, DFont5, Brushes.Black, 40, 111)
             Appoggio = MyDataReader.Item(2).ToString + "   N° " + MyDataReader.Item(3).ToString
@@ -159,10 +161,10 @@ Partial Class DelRicevutaFiscale
                 Else 'descrizione art su piu righe - cicla fino alla fine chiudendo la riga delle prezzo/qta/ecc
 
                     Dim Righe_I As Integer
-                    ' Rows used by this description: 80 characters give Int(80 / 36) + 1 = 3 rows.
+                    ' Rows used by this description: 80 characters give Int(80 / 35) + 1 = 3 rows.
                     ' Chunks 0-35 and 35-70 each advance the row, and the last 10 characters stay
                     ' on the third row with the amounts.
-                    Righe_I = Int(DataGridView1.Rows(RigaI).Cells(3).Value.ToString().Length / 36) + 1
+                    Righe_I = Int(DataGridView1.Rows(RigaI).Cells(3).Value.ToString().Length / 35) + 1
                     Dim c As Integer
                     c = 0
                     For w As Integer = 0 To Righe_I - 1
@@ -245,7 +247,7 @@ Partial Class DelRicevutaFiscale
                     ' that length sets the alignment width.
                     Appoggio = VA1.ToString.Substring(0, VA1.ToString.IndexOf(",") + 2)
                     If UBound(Split(VA1, ",")) = 1 Then
-                        If Appoggio.LastIndexOf(",") = Appoggio.Length - 2 Then
+                        If VA1.ToString.LastIndexOf(",") = VA1.ToString.Length - 2 Then
                             x = 10 : APPINIZIO = "0"
                         ElseIf Appoggio.LastIndexOf(",") = Appoggio.Length - 1 Then
                             x = 20 : APPINIZIO = "00"
@@ -265,7 +267,7 @@ Partial Class DelRicevutaFiscale
 
                     Appoggio = VA2.ToString.Substring(0, VA2.ToString.IndexOf(",") + 2)
                     If UBound(Split(VA2, ",")) = 1 Then
-                        If Appoggio.LastIndexOf(",") = Appoggio.Length - 2 Then
+                        If VA2.ToString.LastIndexOf(",") = VA2.ToString.Length - 2 Then
                             x = 10 : APPINIZIO = "0"
                         ElseIf Appoggio.LastIndexOf(",") = Appoggio.Length - 1 Then
                             x = 20 : APPINIZIO = "00"
@@ -286,7 +288,7 @@ Partial Class DelRicevutaFiscale
                     'IMPOSTA
                     APPINIZIO = A2.ToString.Substring(0, A2.ToString.IndexOf(",") + 2)
                     If UBound(Split(A2, ",")) = 1 Then
-                        If APPINIZIO.LastIndexOf(",") = APPINIZIO.Length - 2 Then
+                        If A2.ToString.LastIndexOf(",") = A2.ToString.Length - 2 Then
                             x = 10 : Appoggio = "0"
                         ElseIf APPINIZIO.LastIndexOf(",") = APPINIZIO.Length - 1 Then
                             x = 20 : Appoggio = "00"
@@ -299,7 +301,7 @@ Partial Class DelRicevutaFiscale
 
                     Appoggio = VA3.ToString.Substring(0, VA3.ToString.IndexOf(",") + 2)
                     If UBound(Split(VA3, ",")) = 1 Then
-                        If Appoggio.LastIndexOf(",") = Appoggio.Length - 2 Then
+                        If VA3.ToString.LastIndexOf(",") = VA3.ToString.Length - 2 Then
                             x = 10 : APPINIZIO = "0"
                         ElseIf Appoggio.LastIndexOf(",") = Appoggio.Length - 1 Then
                             x = 20 : APPINIZIO = "00"
@@ -318,7 +320,7 @@ Partial Class DelRicevutaFiscale
                     'IMPOSTA
                     APPINIZIO = A3.ToString.Substring(0, A3.ToString.IndexOf(",") + 2)
                     If UBound(Split(A3, ",")) = 1 Then
-                        If APPINIZIO.LastIndexOf(",") = APPINIZIO.Length - 2 Then
+                        If A3.ToString.LastIndexOf(",") = A3.ToString.Length - 2 Then
                             x = 10 : Appoggio = "0"
                         ElseIf APPINIZIO.LastIndexOf(",") = APPINIZIO.Length - 1 Then
                             x = 20 : Appoggio = "00"
@@ -331,7 +333,7 @@ Partial Class DelRicevutaFiscale
 
                     IMponibileiva = VA4.ToString.Substring(0, VA4.ToString.IndexOf(",") + 2)
                     If UBound(Split(IMponibileiva, ",")) = 1 Then
-                        If IMponibileiva.LastIndexOf(",") = IMponibileiva.Length - 2 Then
+                        If VA4.ToString.LastIndexOf(",") = VA4.ToString.Length - 2 Then
                             x = 10 : Appoggio = "0"
                         ElseIf IMponibileiva.LastIndexOf(",") = IMponibileiva.Length - 1 Then
                             x = 20 : Appoggio = "00"
@@ -349,7 +351,7 @@ Partial Class DelRicevutaFiscale
                     'IMPOSTA
                     IVAT4 = A4.ToString.Substring(0, A4.ToString.IndexOf(",") + 2)
                     If UBound(Split(A4, ",")) = 1 Then
-                        If IVAT4.LastIndexOf(",") = IVAT4.Length - 2 Then
+                        If A4.ToString.LastIndexOf(",") = A4.ToString.Length - 2 Then
                             x = 10 : Appoggio = "0"
                         ElseIf IVAT4.LastIndexOf(",") = IVAT4.Length - 1 Then
                             x = 20 : Appoggio = "00"
@@ -369,7 +371,7 @@ Partial Class DelRicevutaFiscale
             'IMPONIBILE TOTALE
             TOTImp = ImponSomma.ToString.Substring(0, ImponSomma.ToString.IndexOf(",") + 2)
             If UBound(Split(ImponSomma, ",")) = 1 Then
-                If TOTImp.LastIndexOf(",") = TOTImp.Length - 2 Then
+                If ImponSomma.ToString.LastIndexOf(",") = ImponSomma.ToString.Length - 2 Then
                     x = 10 : Appoggio = "0"
                 ElseIf TOTImp.LastIndexOf(",") = TOTImp.Length - 1 Then
                     x = 20 : Appoggio = "00"
@@ -386,7 +388,7 @@ Partial Class DelRicevutaFiscale
 
             TOTADD = ToT.ToString.Substring(0, ToT.ToString.IndexOf(",") + 2)
             If UBound(Split(ToT, ",")) = 1 Then
-                If TOTADD.LastIndexOf(",") = TOTADD.Length - 2 Then
+                If ToT.ToString.LastIndexOf(",") = ToT.ToString.Length - 2 Then
                     x = 10 : Appoggio = "0"
                 ElseIf TOTADD.LastIndexOf(",") = TOTADD.Length - 1 Then
                     x = 20 : Appoggio = "00"
@@ -401,10 +403,10 @@ Partial Class DelRicevutaFiscale
             ' an error that goes to Chiudi1.
             totfat = ToT - ImponSomma + TextBox15.Text * 1 + TextBox16.Text * 1 + TextBox17.Text * 1
 
-            APPfine = totfat.ToString.Substring(0, APPfine.ToString.IndexOf(",") + 2)
+            APPfine = totfat.ToString.Substring(0, totfat.ToString.IndexOf(",") + 2)
 
             If UBound(Split(totfat, ",")) = 1 Then
-                If APPfine.LastIndexOf(",") = APPfine.Length - 2 Then
+                If totfat.ToString.LastIndexOf(",") = totfat.ToString.Length - 2 Then
                     x = 10 : Appoggio = "0"
                 ElseIf APPfine.LastIndexOf(",") = APPfine.Length - 1 Then
                     x = 20 : Appoggio = "00"
@@ -420,7 +422,7 @@ Partial Class DelRicevutaFiscale
 
             IVAT = IVAImponibile.ToString.Substring(0, IVAImponibile.ToString.IndexOf(",") + 2)
             If UBound(Split(IVAImponibile, ",")) = 1 Then
-                If IVAT.LastIndexOf(",") = IVAT.Length - 2 Then
+                If IVAImponibile.ToString.LastIndexOf(",") = IVAImponibile.ToString.Length - 2 Then
                     x = 10 : Appoggio = "0"
                 ElseIf IVAT.LastIndexOf(",") = IVAT.Length - 1 Then
                     x = 20 : Appoggio = "00"
@@ -503,6 +505,9 @@ Partial Class DelRicevutaFiscale
         If objConnection.State = ConnectionState.Open Then objConnection.Close()
 Chiudi1:
         If Err.Number <> 0 Then
+            If MyDataReader IsNot Nothing AndAlso Not MyDataReader.IsClosed Then MyDataReader.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
+            STARTC = 0 : ENDC = 0 : NumPagParziale = 1 : RIGHEfatte = 0
             ' In your error handler:
             MsgBox("Unexpected error" & Err.Number.ToString() + " in Form " + Me.Name.ToString() & vbNewLine & "Contattare il Fornitore del Software per segnalare l'errore.")
             ' Appended to Error.log beside the executable; the file is created if missing.
@@ -512,6 +517,7 @@ Chiudi1:
         Else
             ' Else portion of On Error GoTo 
         End If
+        DFont.Dispose() : DFont2.Dispose() : DFont2b.Dispose() : DFont3.Dispose() : DFont4.Dispose() : DFont5.Dispose()
 
     End Sub
 
