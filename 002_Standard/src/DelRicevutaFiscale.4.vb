@@ -346,10 +346,8 @@ myerror:
         On Error Resume Next
         Dim CIFRA1 As Double
         Dim PREZZO1 As Double
-        ' Here the deducted amount is compared with the unit price alone, not with quantity times
-        ' price.
         CIFRA1 = TextBox14.Text
-        PREZZO1 = TextBox12.Text
+        PREZZO1 = (TextBox12.Text * 1) * TextBox10.Text
         If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And CIFRA1 <= PREZZO1 Then
 
 
@@ -365,7 +363,7 @@ myerror:
         Dim CIFRA1 As Double
         Dim PREZZO1 As Double
         CIFRA1 = TextBox14.Text
-        PREZZO1 = TextBox12.Text
+        PREZZO1 = (TextBox12.Text * 1) * TextBox10.Text
         If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And CIFRA1 <= PREZZO1 Then
 
 
@@ -406,10 +404,13 @@ myerror:
 
         ' The line must be inserted before the totals are updated, because aggiornatotali reads
         ' the last row of DataGridView1.
+        Dim righePrima As Integer = DataGridView1.Rows.Count
         inserisciriga()
 
 
-        aggiornatotali()
+        If DataGridView1.Rows.Count > righePrima Then
+            aggiornatotali()
+        End If
     End Sub
     Private Sub aggiornatotali()
 
@@ -457,6 +458,7 @@ myerror:
 
     Private Sub inserisciriga()
         Dim co As Object
+        Dim righePrima As Integer = DataGridView1.Rows.Count
 
         On Error GoTo myerror
 
@@ -515,6 +517,10 @@ myerror:
 
 
 myerror:
+
+        If DataGridView1.Rows.Count > righePrima Then
+            DataGridView1.Rows.RemoveAt(DataGridView1.Rows.Count - 1)
+        End If
 
         MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
         Dim mypatherror = Application.StartupPath & "\Error.log"
