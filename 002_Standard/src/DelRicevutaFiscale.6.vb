@@ -200,6 +200,9 @@ HandleError:
             ' in this method are what give the log its Line value. Without them it logs 0.
             File.AppendAllText(filepath, Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & ControlChars.CrLf)
         End If
+        If oReader2 IsNot Nothing AndAlso Not oReader2.IsClosed Then oReader2.Close()
+        If oReader3 IsNot Nothing AndAlso Not oReader3.IsClosed Then oReader3.Close()
+        If objConnection.State = 1 Then objConnection.Close()
     End Sub
     Private Sub ComboBox8_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox8.SelectedIndexChanged
         Button3.Enabled = True
