@@ -13,8 +13,8 @@ Partial Public Class DelRicevutaFiscale
         On Error Resume Next
 
         Dim cmd2 As New OleDb.OleDbCommand
-        ' The connection is opened only if it is closed, and it is closed again at the end of a
-        ' page that finished without error.
+        ' The connection is opened only if it is closed, and it is closed again at the end of the
+        ' page, by Err_Hand after an error.
         If objConnection.State = ConnectionState.Closed Then
             objConnection.Open()
         End If
@@ -49,7 +49,9 @@ Partial Public Class DelRicevutaFiscale
         ' image, whose bottom is at y=110. Without a logo, it uses 11pt bold from y=20, stepping
         ' 25.
         If System.IO.File.Exists(ckimg) Then
-            e.Graphics.DrawImage(Image.FromFile(ckimg), 40, 10, 200, 100)
+            Dim logo As Image = Image.FromFile(ckimg)
+            e.Graphics.DrawImage(logo, 40, 10, 200, 100)
+            logo.Dispose()
 
             Dim Ragione As String = rd(1).ToString
             e.Graphics.DrawString(Ragione, mod7, Brushes.Black, 40, 111)
@@ -223,7 +225,7 @@ Partial Public Class DelRicevutaFiscale
                     Dim Totale_daPagare4 = somma1.ToString.Substring(0, somma1.ToString.IndexOf(",") + 2)
 
                     If UBound(Split(somma1, ",")) = 1 Then
-                        If Totale_daPagare4.LastIndexOf(",") = Totale_daPagare4.Length - 2 Then
+                        If somma1.ToString.LastIndexOf(",") = somma1.ToString.Length - 2 Then
                             punto = 10
                             spazio = "0"
                         ElseIf Totale_daPagare4.LastIndexOf(",") = Totale_daPagare4.Length - 1 Then
@@ -245,7 +247,7 @@ Partial Public Class DelRicevutaFiscale
                     e.Graphics.DrawString(truet1 & ",00", mod10, Brushes.Black, 300 - Int(truet1.ToString.Length) * 5 + punto, 873)
                     Dim Totale_daPagare13 = somma3.ToString.Substring(0, somma3.ToString.IndexOf(",") + 2)
                     If UBound(Split(somma3, ",")) = 1 Then
-                        If Totale_daPagare13.LastIndexOf(",") = Totale_daPagare13.Length - 2 Then
+                        If somma3.ToString.LastIndexOf(",") = somma3.ToString.Length - 2 Then
                             punto = 10
                             spazio = "0"
                         ElseIf Totale_daPagare13.LastIndexOf(",") = Totale_daPagare13.Length - 1 Then
@@ -267,7 +269,7 @@ Partial Public Class DelRicevutaFiscale
                     truet3 = Math.Round(truet3, 2, MidpointRounding.AwayFromZero)
                     Dim Totale_daPagare5 = truet3.ToString.Substring(0, truet3.ToString.IndexOf(",") + 2)
                     If UBound(Split(truet3, ",")) = 1 Then
-                        If Totale_daPagare5.LastIndexOf(",") = Totale_daPagare5.Length - 2 Then
+                        If truet3.ToString.LastIndexOf(",") = truet3.ToString.Length - 2 Then
                             punto = 10
                             spazio = "0"
                         ElseIf Totale_daPagare5.LastIndexOf(",") = Totale_daPagare5.Length - 1 Then
@@ -283,7 +285,7 @@ Partial Public Class DelRicevutaFiscale
                     e.Graphics.DrawString(truet3 & spazio, mod10, Brushes.Black, 300 - Int(Totale_daPagare5.ToString.Length) * 5 + punto, 873 + 22)
                     Dim Totale_daPagare3 = somma3F.ToString.Substring(0, somma3F.ToString.IndexOf(",") + 2)
                     If UBound(Split(somma3F, ",")) = 1 Then
-                        If Totale_daPagare3.LastIndexOf(",") = Totale_daPagare3.Length - 2 Then
+                        If somma3F.ToString.LastIndexOf(",") = somma3F.ToString.Length - 2 Then
                             punto = 10
                             spazio = "0"
                         ElseIf Totale_daPagare3.LastIndexOf(",") = Totale_daPagare3.Length - 1 Then
@@ -302,7 +304,7 @@ Partial Public Class DelRicevutaFiscale
                     trueT2 = Math.Round(trueT2, 2, MidpointRounding.AwayFromZero)
                     Dim Totale_daPagare6 = trueT2.ToString.Substring(0, trueT2.ToString.IndexOf(",") + 2)
                     If UBound(Split(trueT2, ",")) = 1 Then
-                        If Totale_daPagare6.LastIndexOf(",") = Totale_daPagare6.Length - 2 Then
+                        If trueT2.ToString.LastIndexOf(",") = trueT2.ToString.Length - 2 Then
                             punto = 10
                             spazio = "0"
                         ElseIf Totale_daPagare6.LastIndexOf(",") = Totale_daPagare6.Length - 1 Then
@@ -318,7 +320,7 @@ Partial Public Class DelRicevutaFiscale
                     e.Graphics.DrawString(trueT2 & spazio, mod10, Brushes.Black, 300 - Int(Totale_daPagare6.ToString.Length) * 5 + punto, 917)
                     Dim Totale_daPagare7 = somma4.ToString.Substring(0, somma4.ToString.IndexOf(",") + 2)
                     If UBound(Split(Totale_daPagare7, ",")) = 1 Then
-                        If Totale_daPagare7.LastIndexOf(",") = Totale_daPagare7.Length - 2 Then
+                        If somma4.ToString.LastIndexOf(",") = somma4.ToString.Length - 2 Then
                             punto = 10
                             spazio = "0"
                         ElseIf Totale_daPagare7.LastIndexOf(",") = Totale_daPagare7.Length - 1 Then
@@ -338,7 +340,7 @@ Partial Public Class DelRicevutaFiscale
                     truet4 = Math.Round(truet4, 2, MidpointRounding.AwayFromZero)
                     Dim Totale_daPagare8 = truet4.ToString.Substring(0, truet4.ToString.IndexOf(",") + 2)
                     If UBound(Split(truet4, ",")) = 1 Then
-                        If Totale_daPagare8.LastIndexOf(",") = Totale_daPagare8.Length - 2 Then
+                        If truet4.ToString.LastIndexOf(",") = truet4.ToString.Length - 2 Then
                             punto = 10
                             spazio = "0"
                         ElseIf Totale_daPagare8.LastIndexOf(",") = Totale_daPagare8.Length - 1 Then
@@ -360,7 +362,7 @@ Partial Public Class DelRicevutaFiscale
             imposta1 = imposta2 + imposta4 + imposta3F + imposta3
             Dim Totale_daPagare9 = imposta1.ToString.Substring(0, imposta1.ToString.IndexOf(",") + 2)
             If UBound(Split(imposta1, ",")) = 1 Then
-                If Totale_daPagare9.LastIndexOf(",") = Totale_daPagare9.Length - 2 Then
+                If imposta1.ToString.LastIndexOf(",") = imposta1.ToString.Length - 2 Then
                     punto = 10
                     spazio = "0"
                 ElseIf Totale_daPagare9.LastIndexOf(",") = Totale_daPagare9.Length - 1 Then
@@ -378,7 +380,7 @@ Partial Public Class DelRicevutaFiscale
             Dim omo As Object = somma1 + somma3 + somma3F + somma4
             Totale_daPagare = omo.ToString.Substring(0, omo.ToString.IndexOf(",") + 2)
             If UBound(Split(omo, ",")) = 1 Then
-                If Totale_daPagare.LastIndexOf(",") = Totale_daPagare.Length - 2 Then
+                If omo.ToString.LastIndexOf(",") = omo.ToString.Length - 2 Then
                     punto = 10
                     spazio = "0"
                 ElseIf Totale_daPagare.LastIndexOf(",") = Totale_daPagare.Length - 1 Then
@@ -397,9 +399,9 @@ Partial Public Class DelRicevutaFiscale
             ' non-numeric text raises an error and jumps to Err_Hand. For example, omo 122,
             ' imposta1 22 and charges 5, 0, 0 give 105.
             Dim omo2 As Double = CDbl(omo - imposta1 + (TextBox15.Text * 1) + (TextBox16.Text * 1) + (TextBox17.Text * 1))
-            Totale_daPagare2 = omo2.ToString.Substring(0, Totale_daPagare2.ToString.IndexOf(",") + 2)
+            Totale_daPagare2 = omo2.ToString.Substring(0, omo2.ToString.IndexOf(",") + 2)
             If UBound(Split(omo2, ",")) = 1 Then
-                If Totale_daPagare2.LastIndexOf(",") = Totale_daPagare2.Length - 2 Then
+                If omo2.ToString.LastIndexOf(",") = omo2.ToString.Length - 2 Then
                     punto = 10
                     spazio = "0"
                 ElseIf Totale_daPagare2.LastIndexOf(",") = Totale_daPagare2.Length - 1 Then
@@ -418,7 +420,7 @@ Partial Public Class DelRicevutaFiscale
             Dim Totale_daPagare11 As Double = CDbl(truet1 + truet3 + trueT2 + truet4)
             Dim Totale_daPagare12 = Totale_daPagare11.ToString.Substring(0, Totale_daPagare11.ToString.IndexOf(",") + 2)
             If UBound(Split(Totale_daPagare11, ",")) = 1 Then
-                If Totale_daPagare12.LastIndexOf(",") = Totale_daPagare12.Length - 2 Then
+                If Totale_daPagare11.ToString.LastIndexOf(",") = Totale_daPagare11.ToString.Length - 2 Then
                     punto = 10
                     spazio = "0"
                 ElseIf Totale_daPagare12.LastIndexOf(",") = Totale_daPagare12.Length - 1 Then
@@ -522,8 +524,16 @@ Err_Hand:
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbNewLine & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim fileErrore As String = Application.StartupPath & "\Error.log"
             System.IO.File.AppendAllText(fileErrore, Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - " & "Error Number: " & CStr(Err.Number) & " Line:" & CStr(Erl()) & " in Form " & Me.Name.ToString & " - " & "Descrizione Tecnica: " & Err.Description & vbNewLine)
+            If rd IsNot Nothing Then rd.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
         Else
         End If
+        modello.Dispose()
+        mod10.Dispose()
+        mod11.Dispose()
+        mod1.Dispose()
+        intestazione.Dispose()
+        mod7.Dispose()
 
     End Sub
 
