@@ -210,7 +210,7 @@ Public Class DettagliLenteDX
     Private Sub TextBox88_TextChanged(sender As Object, e As EventArgs) Handles TextBox88.TextChanged
         ' VB And/Or do not short-circuit, so both check functions run on every keystroke. Each one
         ' returns 0 for the wrong length, which is why each keeps its own length test. A 12 or 13
-        ' character code containing a non-digit makes Int throw inside the check.
+        ' character code containing a non-digit makes the check return 0.
         If (TextBox88.Text.Length = 12 And controllaseUPC(TextBox88.Text) = 1) Or (TextBox88.Text.Length = 13 And controllaseEAN(TextBox88.Text) = 1) Then
             ' Magazzino looks in the shop's Merce stock. Listini looks in the price lists in
             ' Upgrade.mdb.
@@ -279,6 +279,11 @@ err_handler:
             File.AppendAllText(fileLogLocation, Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCr & vbLf)
         Else
         End If
+        If objConnection.State = ConnectionState.Open Then
+
+            objConnection.Close()
+
+        End If
     End Sub
     ''' <summary>
     ''' Same flow as riempiLENTEdamerce, but against Listini in Upgrade.mdb. Cyl is not filled from
@@ -331,6 +336,11 @@ err_handler:
             File.AppendAllText(fileLogLocation, Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCr & vbLf)
         Else
         End If
+        If objConnection2.State = ConnectionState.Open Then
+
+            objConnection2.Close()
+
+        End If
     End Sub
     ''' <summary>
     ''' Returns 1 when the 13th digit is the EAN-13 check digit, otherwise 0. Index 0 of the array
@@ -348,6 +358,7 @@ err_handler:
         Dim pari, dispari, somma_ponderata As Integer
         If textboxbb.Length = 13 Then
             For contatore = 1 To 13 Step 1
+                If textboxbb(contatore - 1) < "0"c Or textboxbb(contatore - 1) > "9"c Then Return 0
                 ean_array(contatore) = Int(textboxbb.Substring(contatore - 1, 1).ToString)
             Next contatore
             dispari = ean_array(1) + ean_array(3) + ean_array(5) + ean_array(7) + ean_array(9) + ean_array(11)
@@ -386,6 +397,7 @@ err_handler:
 
         If textboxAA.Length = 12 Then
             For contatore = 1 To 12 Step 1
+                If textboxAA(contatore - 1) < "0"c Or textboxAA(contatore - 1) > "9"c Then Return 0
                 ean_array(contatore) = Int(textboxAA.Substring(contatore - 1, 1).ToString)
             Next contatore
             dispari = ean_array(1) + ean_array(3) + ean_array(5) + ean_array(7) + ean_array(9) + ean_array(11)
@@ -438,11 +450,11 @@ err_handler:
             TextBox18.Text = SchedaCliente.DataGridView1.Item(2, riga).Value
             Select Case riga
                 Case 0
-                    colonna = 2
+                    colonna = 0
                 Case 1
                     colonna = 0
                 Case 2
-                    colonna = 1
+                    colonna = 0
             End Select
             ' The difference is formatted by ControlloDecimanli, e.g. 2.5 becomes "+2,50".
             TextBox21.Text = ControlloDecimanli(SchedaCliente.DataGridView1.Item(colonna, 2).Value - SchedaCliente.DataGridView1.Item(0, riga).Value)
@@ -589,8 +601,8 @@ err_handler:
         TextBox7.Text = ComboBox6.Text
     End Sub
     ''' <summary>
-    ''' Suggestion lists are the distinct values already saved in DettaglioLenteSX. Items are
-    ''' appended without clearing, so each press of Button3 adds the lists again. The progress steps
+    ''' Suggestion lists are the distinct values already saved in DettaglioLenteSX. The lists are
+    ''' cleared first, so each press of Button3 loads them afresh. The progress steps
     ''' are fixed percentages, not proportional to rows.
     ''' </summary>
     Private Sub RiempiComboRapide()
@@ -600,6 +612,13 @@ err_handler:
 
         End If
 
+        ComboBox2.Items.Clear()
+        ComboBox3.Items.Clear()
+        ComboBox4.Items.Clear()
+        ComboBox5.Items.Clear()
+        ComboBox6.Items.Clear()
+        ComboBox8.Items.Clear()
+        ComboBox9.Items.Clear()
         ProgressBar1.Value = 0
         Dim sql As String = "SELECT count(*) FROM (SELECT Distinct(TipoLente) FROM DettaglioLenteSX ORDER BY TipoLente)"
         Dim cmd As New OleDb.OleDbCommand(sql, objConnection)
