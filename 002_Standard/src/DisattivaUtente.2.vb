@@ -67,6 +67,9 @@ Public Class DisattivaUtente
 ' logged.
 bye:
         If Err.Number <> 0 Then
+            If objReader IsNot Nothing AndAlso Not objReader.IsClosed Then objReader.Close()
+            If objReader1 IsNot Nothing AndAlso Not objReader1.IsClosed Then objReader1.Close()
+            If objConnection.State = objConnection.State.Open Then objConnection.Close()
             erroretext = {"Unexpected error", Err.Number.ToString, " in Form ", Name.ToString, vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore."}
             MsgBox(String.Concat(erroretext))
             erroretext = {DateTime.Now.Day.ToString, "/", DateTime.Now.Month.ToString, "/", DateTime.Now.Year.ToString, " Ora:", CStr(DateTime.Now.Hour), ":", CStr(DateTime.Now.Minute), " - Error Number: ", CStr(Err.Number), " Line:", CStr(Err.Erl), " in Form ", Name.ToString, " - Descrizione Tecnica: ", Err.Description, vbCrLf}
@@ -118,6 +121,8 @@ bye:
 
 bye:
         If Err.Number <> 0 Then
+            If objReader IsNot Nothing AndAlso Not objReader.IsClosed Then objReader.Close()
+            If objConnection.State = objConnection.State.Open Then objConnection.Close()
             erroretext = {"Unexpected error", Err.Number.ToString, " in Form ", Name.ToString, vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore."}
             MsgBox(String.Concat(erroretext))
             erroretext = {DateTime.Now.Day.ToString, "/", DateTime.Now.Month.ToString, "/", DateTime.Now.Year.ToString, " Ora:", CStr(DateTime.Now.Hour), ":", CStr(DateTime.Now.Minute), " - Error Number: ", CStr(Err.Number), " Line:", CStr(Err.Erl), " in Form ", Name.ToString, " - Descrizione Tecnica: ", Err.Description, vbCrLf}
