@@ -65,22 +65,25 @@ Partial Public Class ecommerce
 
         Dim objCommand As New MySqlCommand(Appoggio, objConnection2)
         objCommand.Parameters.AddWithValue("@idiva", IDiva)
-        Dim objReader As MySqlDataReader
+        Dim objReader As MySqlDataReader = Nothing
 
+        Try
         objReader = objCommand.ExecuteReader()
-        objReader.Read()
 
         ' Column 3 holds the category name as text such as "IVA 22%"; stripping "IVA " and "%"
         ' leaves 22.
-        Iva = Int(objReader.Item(3).ToString.Replace("IVA ", "").Replace("%", ""))
+        If objReader.Read() Then Iva = objReader.Item(3).ToString.Replace("IVA ", "").Replace("%", "")
 
         objReader.Close()
 
-        If IsNumeric(Iva) = False Then Iva = 0
+        If IsNumeric(Iva) = False Then Iva = 0 Else Iva = Int(Iva)
 
+        Finally
+        If objReader IsNot Nothing Then objReader.Close()
         If objConnection2.State = ConnectionState.Open Then
             objConnection2.Close()
         End If
+        End Try
 
         Return Iva
 
@@ -283,6 +286,7 @@ Partial Public Class ecommerce
         If NumeroDocumento = 0 Then
             Label17.Text = "Q.tà : "
 
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             Exit Sub
         End If
 
@@ -345,6 +349,7 @@ errore:
 
         If Err.Number = 0 Then
         Else
+            If objConnection IsNot Nothing Then objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
 
             Dim fileName As String = Application.StartupPath & "\Error.log"
