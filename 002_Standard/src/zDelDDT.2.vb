@@ -116,6 +116,7 @@ Partial Public Class zDelDDT
 
 Fine:
         If Err.Number <> 0 Then
+            If objConnectionbis.State = ConnectionState.Open Then objConnectionbis.Close()
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim FILE_NAME As String = Application.StartupPath & "\Error.log"
             System.IO.File.AppendAllText(FILE_NAME, "" & Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute() & " - Error Number: " & Err.Number.ToString & " Line:" & Err.Erl().ToString & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description() & vbCrLf)
