@@ -52,7 +52,9 @@ Partial Public Class zDelDDT
         ' When the logo file exists, the header is printed below it in the smaller font. Otherwise
         ' it is printed from the top of the page in the larger font.
         If (System.IO.File.Exists(path)) Then
-            e.Graphics.DrawImage(Image.FromFile(path), 40, 10, 200, 100)
+            Dim logo As Image = Image.FromFile(path)
+            e.Graphics.DrawImage(logo, 40, 10, 200, 100)
+            logo.Dispose()
             stringatelefonofax = reader(1).ToString
             e.Graphics.DrawString(stringatelefonofax, fontcodiceasl, Brushes.Black, 40, 111)
 
@@ -144,7 +146,7 @@ DateTimePicker1.Value.Date.Year.ToString()
         ' STARTC and ENDC carry over between PrintPage calls, so each call continues where the
         ' previous page stopped. Every page but the last takes the next 20 rows; the last runs up
         ' to NumeroRighe. With 45 rows the pages cover rows 0-19, 20-39 and 40-44.
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             STARTC = ENDC
             ENDC = NumeroRighe
         Else
@@ -191,7 +193,7 @@ DateTimePicker1.Value.Date.Year.ToString()
         Next
 
 
-        If NumPagParziale = NumPagine Then 'footer
+        If NumPagParziale >= NumPagine Then 'footer
 
             Dim totaliva0 As Double = 0
             Dim totaliva4 As Double = 0
@@ -376,7 +378,7 @@ DateTimePicker1.Value.Date.Year.ToString()
             ' Multiplying by 1 forces the three text boxes to a number. Non-numeric text raises an
             ' error and sends control to the handler.
             puntoquattro = totalefattura - totaleiva + TextBox15.Text * 1 + TextBox16.Text * 1 + TextBox17.Text * 1
-            puntoquattroSTRINGA = puntoquattro.ToString.Substring(0, puntoquattroSTRINGA.ToString.IndexOf(",") + 2)
+            puntoquattroSTRINGA = puntoquattro.ToString.Substring(0, puntoquattro.ToString.IndexOf(",") + 2)
 
             If UBound(Split(puntoquattro, ",")) = 1 Then
                 aa = 20
@@ -481,6 +483,7 @@ ErronedatiDDT:
             System.IO.File.AppendAllText(LogPathName, stringa)
 
         End If
+        fontstandard.Dispose() : fontconsumabili.Dispose() : fontarticoli.Dispose() : fontfooter.Dispose() : fontbarcode.Dispose() : fontcodiceasl.Dispose()
 
     End Sub
 End Class
