@@ -116,6 +116,7 @@ Partial Public Class zDelDDT
 L0:
         ' Error Handling 
         If Err.Number <> 0 Then
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
 
         ' Shows the error number, then appends date, time, number, Erl and description to
         ' Error.log in the startup folder and leaves the sub.
@@ -181,6 +182,7 @@ L0:
 L0:
         ' Error Handling
         If Err.Number <> 0 Then
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
 
         MsgBox("Unexpected error" + Err.Number.ToString + " in Form " + Me.Name.ToString + vbNewLine + "Contattare il Fornitore del Software per segnalare l'errore.")
         IO.File.AppendAllText(Application.StartupPath + "\Error.log", Date.Now.Day.ToString + "/" + Date.Now.Month.ToString + "/" + Date.Now.Year.ToString + " Ora:" + CStr(Date.Now.Hour) + ":" + CStr(Date.Now.Minute) + " - Error Number: " + CStr(Err.Number) + " Line:" + CStr(Err.Erl) + " in Form " + Me.Name.ToString + " - Descrizione Tecnica: " + Err.Description + vbNewLine)
