@@ -86,7 +86,7 @@ errore:
                 t = 0
                 ' The rate text selects the summary row: Esente is row 0, 4 is row 1, 10 is row 2
                 ' and 20 is row 3. Any other value leaves t at 0.
-                Select Case DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value.ToString
+                Select Case DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(6).Value.ToString
                     Case "Esente"
                         t = 0
                         riga = 0
@@ -102,11 +102,11 @@ errore:
                 End Select
                 ' The removed row's values are taken off summary row t and off the totals row
                 ' before the row itself is removed, because they are read through CurrentRow.
-                DataGridView2.Rows(t).Cells(0).Value = DataGridView2.Rows(t).Cells(0).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(4).Value
-                DataGridView2.Rows(t).Cells(2).Value = DataGridView2.Rows(t).Cells(2).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(6).Value
-                DataGridView2.Rows(t).Cells(3).Value = DataGridView2.Rows(t).Cells(3).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value
-                DataGridView3.Rows(0).Cells(0).Value = DataGridView3.Rows(0).Cells(0).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(6).Value
-                DataGridView3.Rows(0).Cells(1).Value = DataGridView3.Rows(0).Cells(1).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value
+                DataGridView2.Rows(t).Cells(0).Value = DataGridView2.Rows(t).Cells(0).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value
+                DataGridView2.Rows(t).Cells(2).Value = DataGridView2.Rows(t).Cells(2).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value
+                DataGridView2.Rows(t).Cells(3).Value = DataGridView2.Rows(t).Cells(3).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(8).Value
+                DataGridView3.Rows(0).Cells(0).Value = DataGridView3.Rows(0).Cells(0).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value
+                DataGridView3.Rows(0).Cells(1).Value = DataGridView3.Rows(0).Cells(1).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(8).Value
                 DataGridView1.Rows.RemoveAt(DataGridView1.CurrentRow.Index)
                 ' When the last row is gone, all four summary rows and the totals are reset to
                 ' "0,00" and Button6 is turned off.
