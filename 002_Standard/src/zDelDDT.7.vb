@@ -400,12 +400,11 @@ errorHandler:
             objReader = objCommand.ExecuteReader()
             objReader.Read()
             DatoLetto = objReader.Item(0).ToString()
-            ' An empty or unreadable Data01 falls back to today, built as day/month/year text and
-            ' turned into a Date by the current culture.
+            ' An empty or unreadable Data01 falls back to today's date.
             If DateTime.TryParse(DatoLetto, Data) Then
                 Data = CDate(DatoLetto)
             Else
-                Data = CStr(DateTime.Today.Day) & "/" & CStr(DateTime.Today.Month) & "/" & CStr(DateTime.Today.Year)
+                Data = DateTime.Today
             End If
             DateTimePicker1.Value = Data
 
@@ -418,6 +417,7 @@ errorHandler:
 
 errorHandler:
         If Err.Number <> 0 Then
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" + Err.Number.ToString + " in Form " + Me.Name.ToString + vbCrLf + "Contattare il Fornitore del Software per segnalare l'errore.")
             File.AppendAllText(Application.StartupPath + "\Error.log", DateTime.Now.Day.ToString + "/" + DateTime.Now.Month.ToString + "/" + DateTime.Now.Year.ToString + " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " + Me.Name.ToString + " - Descrizione Tecnica: " + Err.Description + vbCrLf)
         End If
