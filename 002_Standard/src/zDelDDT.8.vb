@@ -73,9 +73,8 @@ Partial Public Class zDelDDT
                 DataGridView1.Rows(conta).Cells(7).Value = reader3(7)
                 imp = (reader3(4) * reader3(5)) - reader3(7) + (((reader3(4) * reader3(5)) - reader3(7)) * reader3(6))
 
-                ' Int truncates, so a discount between 0 and 1 also takes the Else branch below,
-                ' where the discount is subtracted after VAT.
-                If (Int(DataGridView1.Rows(conta).Cells(7).Value) <> 0) Then
+                ' Only a line with a zero discount takes the Else branch below.
+                If (CDbl(DataGridView1.Rows(conta).Cells(7).Value) <> 0) Then
                     Dim imponibile As Double
                     Dim sconto, PrzUnitIvato As Double
                     Dim ivalotto As Integer
@@ -105,7 +104,7 @@ Partial Public Class zDelDDT
 
                     DataGridView1.Rows(conta).Cells(8).Value = PrzUnitIvato3
                 Else
-                    Dim aliquotariga As Integer
+                    Dim aliquotariga As Integer = 0
                     Select Case DataGridView1.Rows(conta).Cells(6).Value.ToString
 
                         Case "Esente"
@@ -230,6 +229,7 @@ errore:
         End If
 errore:
         If Err.Number <> 0 Then
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbNewLine & "Contattare il Fornitore del Software per segnalare l'errore.")
             System.IO.File.AppendAllText(Application.StartupPath & "\Error.log", Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl() & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbNewLine)
         Else
