@@ -76,6 +76,33 @@ Public Class Documenti
     End Sub
 
     <Test>
+    Public Sub CancellaDDTMostraLeRigheConIvaEScontoEIlTotale()
+        CancellaDDTRighe(False)
+    End Sub
+
+    <Test>
+    Public Sub zCancellaDDTMostraLeRigheConIvaEScontoEIlTotale()
+        CancellaDDTRighe(True)
+    End Sub
+
+    ' The note emitted with rows that carry a rate and a discount (stored as a fraction and an
+    ' amount): 2 Montatura at 50,00 and 10%, then 1 Astuccio exempt, then 2 Lenti at 10,00 and 10%
+    ' less 0,50. Cancella DDT shows each row at its own rate and discount, and their sum as Tot.DDT.
+    Private Shared Sub CancellaDDTRighe(ByVal remota As Boolean)
+        Prova(remota, Sub(principale, messaggi)
+                          Emesso(principale, messaggi, "DDT", remota)
+                          Leggi(remota, "UPDATE ContenutoDDT SET AliquotaIVA=0.1 WHERE Descrizione='Montatura';" &
+                                "INSERT INTO ContenutoDDT (Fattura,Descrizione,Un,Quantità,PrezzoUni,AliquotaIVA,Sconto,CODICE) SELECT Fattura,'Lenti',Un,2,10,0.1,0.5,CODICE FROM ContenutoDDT WHERE Descrizione='Astuccio';")
+                          Premi(principale, "CancellaToolStripMenuItem")
+                          Dim ddt As Form = Carica(If(remota, "zDelDDT", "DelDDT"))
+                          Dim righe As DataGridView = Casella(ddt, "DataGridView1")
+                          Assert.AreEqual({110.0, 5.0, 21.45}, righe.Rows.Cast(Of DataGridViewRow).Select(Function(r) CDbl(r.Cells(8).Value)).ToArray())
+                          Assert.AreEqual(136.45, CDbl(CType(Casella(ddt, "DataGridView3"), DataGridView).Rows(0).Cells(1).Value), 0.001)
+                          Assert.IsEmpty(messaggi)
+                      End Sub, DialogResult.No)
+    End Sub
+
+    <Test>
     Public Sub ListaDDTMostraIlDocumentoEGeneraLaFattura()
         ListaDDT(False)
     End Sub
