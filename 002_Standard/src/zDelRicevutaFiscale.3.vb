@@ -61,8 +61,8 @@ Partial Public Class zDelRicevutaFiscale
 
         On Error GoTo L0
 
-        ' From here on, any error jumps to L0, where it is shown and logged. The rest of the page
-        ' is skipped, including closing the connection and setting HasMorePages.
+        ' From here on, any error jumps to L0, where it is shown and logged, and where the reader
+        ' and the connection are closed. The rest of the page is skipped, with HasMorePages.
         strQuery = "Select * FROM DatiFatture"
         myWriteData = New MySqlCommand(strQuery, objConnection)
 
@@ -75,7 +75,9 @@ Partial Public Class zDelRicevutaFiscale
         ' With a logo file, the header uses the small font below the logo (y 111-151). Without
         ' one, it uses the larger bold font at the top (y 20-120).
         If File.Exists(LogoCln) Then
-            e.Graphics.DrawImage(Image.FromFile(LogoCln), 40, 10, 200, 100)
+            Dim LogoImg As Image = Image.FromFile(LogoCln)
+            e.Graphics.DrawImage(LogoImg, 40, 10, 200, 100)
+            LogoImg.Dispose()
             'Ditta Mittente
             strQuery = rdr(1).ToString
             e.Graphics.DrawString(strQuery, FontGrande, Brushes.Black, 40, 111)
@@ -225,9 +227,9 @@ Partial Public Class zDelRicevutaFiscale
                 Else
 
                     ' This is the number of lines the description takes. For example, a
-                    ' 50-character text gives Int(50 / 36) + 1 = 2 lines: characters 0-34, then
+                    ' 50-character text gives Int(50 / 35) + 1 = 2 lines: characters 0-34, then
                     ' 35-49.
-                    RIGHEcorpo = Int(DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length / 36) + 1
+                    RIGHEcorpo = Int(DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length / 35) + 1
 
                     CarDaMostrare = 0
 
@@ -353,7 +355,7 @@ Partial Public Class zDelRicevutaFiscale
                     ' a shift of 10. A comma in the last place gets "00" and a shift of 20. No
                     ' comma gets ",00" and no shift.
                     If UBound(Split(TOTALEIVA1, ",", -1, CompareMethod.Binary), 1) = 1 Then
-                        If TEMP2.LastIndexOf(",") = TEMP2.Length - 2 Then
+                        If TOTALEIVA1.ToString.LastIndexOf(",") = TOTALEIVA1.ToString.Length - 2 Then
                             VirgolaOK = 10
                             VirgolaPV = "0"
                         ElseIf TEMP2.LastIndexOf(",") = TEMP2.Length - 1 Then
@@ -382,7 +384,7 @@ Partial Public Class zDelRicevutaFiscale
                     TEMP1 = TOTALEIVA2.ToString.Substring(0, TOTALEIVA2.ToString.IndexOf(",") + 2)
 
                     If UBound(Split(TOTALEIVA2, ",", -1, CompareMethod.Binary), 1) = 1 Then
-                        If TEMP1.LastIndexOf(",") = TEMP1.Length - 2 Then
+                        If TOTALEIVA2.ToString.LastIndexOf(",") = TOTALEIVA2.ToString.Length - 2 Then
                             VirgolaOK = 10
                             VirgolaPV = "0"
                         ElseIf TEMP1.LastIndexOf(",") = TEMP1.Length - 1 Then
@@ -407,7 +409,7 @@ Partial Public Class zDelRicevutaFiscale
                     IVA2 = Math.Round(IVA2, 2, MidpointRounding.AwayFromZero)
                     TEMP4 = IVA2.ToString.Substring(0, IVA2.ToString.IndexOf(",") + 2)
                     If UBound(Split(IVA2, ",", -1, CompareMethod.Binary), 1) = 1 Then
-                        If TEMP4.LastIndexOf(",") = TEMP4.Length - 2 Then
+                        If IVA2.ToString.LastIndexOf(",") = IVA2.ToString.Length - 2 Then
                             VirgolaOK = 10
                             VirgolaPV = "0"
                         ElseIf TEMP4.LastIndexOf(",") = TEMP4.Length - 1 Then
@@ -427,7 +429,7 @@ Partial Public Class zDelRicevutaFiscale
 
                     TEMP1 = TOTALEIVA3.ToString.Substring(0, TOTALEIVA3.ToString.IndexOf(",") + 2)
                     If UBound(Split(TOTALEIVA3, ",", -1, CompareMethod.Binary), 1) = 1 Then
-                        If TEMP1.LastIndexOf(",") = TEMP1.Length - 2 Then
+                        If TOTALEIVA3.ToString.LastIndexOf(",") = TOTALEIVA3.ToString.Length - 2 Then
                             VirgolaOK = 10
                             VirgolaPV = "0"
                         ElseIf TEMP1.LastIndexOf(",") = TEMP1.Length - 1 Then
@@ -449,7 +451,7 @@ Partial Public Class zDelRicevutaFiscale
                     IVA3 = Math.Round(IVA3, 2, MidpointRounding.AwayFromZero)
                     TEMP1 = IVA3.ToString.Substring(0, IVA3.ToString.IndexOf(",") + 2)
                     If UBound(Split(IVA3, ",", -1, CompareMethod.Binary), 1) = 1 Then
-                        If TEMP1.LastIndexOf(",") = TEMP1.Length - 2 Then
+                        If IVA3.ToString.LastIndexOf(",") = IVA3.ToString.Length - 2 Then
                             VirgolaOK = 10
                             VirgolaPV = "0"
                         ElseIf TEMP1.LastIndexOf(",") = TEMP1.Length - 1 Then
@@ -469,7 +471,7 @@ Partial Public Class zDelRicevutaFiscale
 
                     TEMP3 = TOTALEIVA4.ToString.Substring(0, TOTALEIVA4.ToString.IndexOf(",") + 2)
                     If UBound(Split(TEMP3, ",", -1, CompareMethod.Binary), 1) = 1 Then
-                        If TEMP3.LastIndexOf(",") = TEMP3.Length - 2 Then
+                        If TOTALEIVA4.ToString.LastIndexOf(",") = TOTALEIVA4.ToString.Length - 2 Then
                             VirgolaOK = 10
                             VirgolaPV = "0"
                         ElseIf TEMP3.LastIndexOf(",") = TEMP3.Length - 1 Then
@@ -491,7 +493,7 @@ Partial Public Class zDelRicevutaFiscale
                     IVA4 = Math.Round(IVA4, 2, MidpointRounding.AwayFromZero)
                     TEMP4 = IVA4.ToString.Substring(0, IVA4.ToString.IndexOf(",") + 2)
                     If UBound(Split(IVA4, ",", -1, CompareMethod.Binary), 1) = 1 Then
-                        If TEMP4.LastIndexOf(",") = TEMP4.Length - 2 Then
+                        If IVA4.ToString.LastIndexOf(",") = IVA4.ToString.Length - 2 Then
                             VirgolaOK = 10
                             VirgolaPV = "0"
                         ElseIf TEMP4.LastIndexOf(",") = TEMP4.Length - 1 Then
@@ -518,7 +520,7 @@ Partial Public Class zDelRicevutaFiscale
             TOTRIGHEIVA1 = TOTSTAMPA + TOTRIGHEIVA2 + TOTRIGHEIVA3 + TOTRIGHEIVA4
             TEMP1 = TOTRIGHEIVA1.ToString.Substring(0, TOTRIGHEIVA1.ToString.IndexOf(",") + 2)
             If UBound(Split(TOTRIGHEIVA1, ",", -1, CompareMethod.Binary), 1) = 1 Then
-                If TEMP1.LastIndexOf(",") = TEMP1.Length - 2 Then
+                If TOTRIGHEIVA1.ToString.LastIndexOf(",") = TOTRIGHEIVA1.ToString.Length - 2 Then
                     VirgolaOK = 10
                     VirgolaPV = "0"
                 ElseIf TEMP1.LastIndexOf(",") = TEMP1.Length - 1 Then
@@ -540,7 +542,7 @@ Partial Public Class zDelRicevutaFiscale
             TOTAIVA = TOTALEIVA1 + TOTALEIVA2 + TOTALEIVA3 + TOTALEIVA4
             TEMP2 = TOTAIVA.ToString.Substring(0, TOTAIVA.ToString.IndexOf(",") + 2)
             If UBound(Split(TOTAIVA, ",", -1, CompareMethod.Binary), 1) = 1 Then
-                If TEMP2.LastIndexOf(",") = TEMP2.Length - 2 Then
+                If TOTAIVA.ToString.LastIndexOf(",") = TOTAIVA.ToString.Length - 2 Then
                     VirgolaOK = 10
                     VirgolaPV = "0"
                 ElseIf TEMP2.LastIndexOf(",") = TEMP2.Length - 1 Then
@@ -562,9 +564,9 @@ Partial Public Class zDelRicevutaFiscale
             ' non-numeric box raises an error and jumps to L0. For example, net 200, Cells(7)
             ' total 50 and charges 2, 0 and 5 give 157.
             TOTALEFINALE = TOTAIVA - TOTRIGHEIVA1 + (TextBox15.Text * 1) + (TextBox16.Text * 1) + (TextBox17.Text * 1) 'spese varie, bolli e spedizioni
-            TEMPFINALE = TOTALEFINALE.ToString.Substring(0, TEMPFINALE.ToString.IndexOf(",") + 2)
+            TEMPFINALE = TOTALEFINALE.ToString.Substring(0, TOTALEFINALE.ToString.IndexOf(",") + 2)
             If UBound(Split(TOTALEFINALE, ",", -1, CompareMethod.Binary), 1) = 1 Then
-                If TEMPFINALE.LastIndexOf(",") = TEMPFINALE.Length - 2 Then
+                If TOTALEFINALE.ToString.LastIndexOf(",") = TOTALEFINALE.ToString.Length - 2 Then
                     VirgolaOK = 10
                     VirgolaPV = "0"
                 ElseIf TEMPFINALE.LastIndexOf(",") = TEMPFINALE.Length - 1 Then
@@ -586,7 +588,7 @@ Partial Public Class zDelRicevutaFiscale
             TOTIVA = IVA1 + IVA2 + IVA3 + IVA4
             TEMP3 = TOTIVA.ToString.Substring(0, TOTIVA.ToString.IndexOf(",") + 2)
             If UBound(Split(TOTIVA, ",", -1, CompareMethod.Binary), 1) = 1 Then
-                If TEMP3.LastIndexOf(",") = TEMP3.Length - 2 Then
+                If TOTIVA.ToString.LastIndexOf(",") = TOTIVA.ToString.Length - 2 Then
                     VirgolaOK = 10
                     VirgolaPV = "0"
                 ElseIf TEMP3.LastIndexOf(",") = TEMP3.Length - 1 Then
@@ -718,11 +720,15 @@ L0:
         ' This point is reached both normally and after an error. The message and log entry appear
         ' only when an error was raised.
         If Err.Number <> 0 Then
+            If rdr IsNot Nothing AndAlso Not rdr.IsClosed Then rdr.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
+            STARTC = 0 : ENDC = 0 : NumPagParziale = 1 : RIGHEfatte = 0
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbNewLine & "Contattare il Fornitore del Software per segnalare l'errore.")
             ' Each entry is appended to Error.log in the program folder, with the date and time
             ' not zero-padded.
             File.AppendAllText(Application.StartupPath & "\Error.log", Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbNewLine)
         End If
+        FontSottile.Dispose() : FontMedio.Dispose() : FontGrandeGrassetto.Dispose() : FontSottileGrassetto.Dispose() : italic16.Dispose() : FontGrande.Dispose()
 
     End Sub
 
