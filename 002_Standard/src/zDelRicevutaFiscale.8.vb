@@ -39,8 +39,8 @@ Partial Public Class zDelRicevutaFiscale
         Dim c5font As New Font("Arial", 16, FontStyle.Bold)
         Dim c6font As New Font("Arial", 7, FontStyle.Bold)
 
-        ' The connection is opened for this page and closed again at the end of a page that
-        ' completes without error.
+        ' The connection is opened for this page and closed again at the end of the page, by L0
+        ' after an error.
         If objConnection.State = ConnectionState.Closed Then
             objConnection.Open()
         End If
@@ -54,8 +54,7 @@ Partial Public Class zDelRicevutaFiscale
 
         e.Graphics.DrawImage(ArcImg.PictureBox1.Image, 0, 0, 800, 1200)
         ' Up to here errors are ignored, so a failure drawing the background image does not stop
-        ' the page. From here any error jumps to L0, skipping the paging updates and the
-        ' connection close below.
+        ' the page. From here any error jumps to L0, skipping the paging updates below.
         On Error GoTo L0
 
         Dim sQL_MX As String = "Select * FROM DatiFatture"
@@ -69,7 +68,9 @@ Partial Public Class zDelRicevutaFiscale
         ' With a logo file the company lines go under the image in the small bold font. Without
         ' one they take the top of the page in the larger bold font.
         If File.Exists(Immagine) Then
-            e.Graphics.DrawImage(System.Drawing.Image.FromFile(Immagine), 40, 10, 200, 100)
+            Dim LogoImg As System.Drawing.Image = System.Drawing.Image.FromFile(Immagine)
+            e.Graphics.DrawImage(LogoImg, 40, 10, 200, 100)
+            LogoImg.Dispose()
             Dim aa As String
             aa = BEPRO_logo.Item(1).ToString
             e.Graphics.DrawString(aa, c6font, Brushes.Black, 40, 111)
@@ -243,7 +244,7 @@ Partial Public Class zDelRicevutaFiscale
                     ' Without a comma IndexOf returns -1 and only the first character is kept.
                     attesaimpon = sispediva.ToString.Substring(0, sispediva.ToString.IndexOf(",") + 2)
                     If UBound(Split(sispediva, ",")) = 1 Then
-                        If attesaimpon.LastIndexOf(",") = attesaimpon.Length - 2 Then
+                        If sispediva.ToString.LastIndexOf(",") = sispediva.ToString.Length - 2 Then
                             Span = 10
                             Varesp = "0"
                         ElseIf attesaimpon.LastIndexOf(",") = attesaimpon.Length - 1 Then
@@ -269,7 +270,7 @@ Partial Public Class zDelRicevutaFiscale
                     attesaimpon = impranoreiva.ToString.Substring(0, impranoreiva.ToString.IndexOf(",") + 2)
 
                     If UBound(Split(impranoreiva, ",")) = 1 Then
-                        If attesaimpon.LastIndexOf(",") = attesaimpon.Length - 2 Then
+                        If impranoreiva.ToString.LastIndexOf(",") = impranoreiva.ToString.Length - 2 Then
                             Span = 10
                             Varesp = "0"
                         ElseIf attesaimpon.LastIndexOf(",") = attesaimpon.Length - 1 Then
@@ -293,7 +294,7 @@ Partial Public Class zDelRicevutaFiscale
 
                     attesaimpon = totiva.ToString.Substring(0, totiva.ToString.IndexOf(",") + 2)
                     If UBound(Split(totiva, ",")) = 1 Then
-                        If attesaimpon.LastIndexOf(",") = attesaimpon.Length - 2 Then
+                        If totiva.ToString.LastIndexOf(",") = totiva.ToString.Length - 2 Then
                             Span = 10
                             Varesp = "0"
                         ElseIf attesaimpon.LastIndexOf(",") = attesaimpon.Length - 1 Then
@@ -312,7 +313,7 @@ Partial Public Class zDelRicevutaFiscale
 
                     attesaimpon = scadiva.ToString.Substring(0, scadiva.ToString.IndexOf(",") + 2)
                     If UBound(Split(scadiva, ",")) = 1 Then
-                        If attesaimpon.LastIndexOf(",") = attesaimpon.Length - 2 Then
+                        If scadiva.ToString.LastIndexOf(",") = scadiva.ToString.Length - 2 Then
                             Span = 10
                             Varesp = "0"
                         ElseIf attesaimpon.LastIndexOf(",") = attesaimpon.Length - 1 Then
@@ -332,7 +333,7 @@ Partial Public Class zDelRicevutaFiscale
 
                     varimponib = iscad.ToString.Substring(0, iscad.ToString.IndexOf(",") + 2)
                     If UBound(Split(iscad, ",")) = 1 Then
-                        If varimponib.LastIndexOf(",") = varimponib.Length - 2 Then
+                        If iscad.ToString.LastIndexOf(",") = iscad.ToString.Length - 2 Then
                             Span = 10
                             Varesp = "0"
                         ElseIf varimponib.LastIndexOf(",") = varimponib.Length - 1 Then
@@ -351,7 +352,7 @@ Partial Public Class zDelRicevutaFiscale
                     varimponoiva = rites10perc.ToString.Substring(0, rites10perc.ToString.IndexOf(",") + 2)
 
                     If UBound(Split(varimponoiva, ",")) = 1 Then
-                        If varimponoiva.LastIndexOf(",") = varimponoiva.Length - 2 Then
+                        If rites10perc.ToString.LastIndexOf(",") = rites10perc.ToString.Length - 2 Then
                             Span = 10
                             Varesp = "0"
                         ElseIf varimponoiva.LastIndexOf(",") = varimponoiva.Length - 1 Then
@@ -371,7 +372,7 @@ Partial Public Class zDelRicevutaFiscale
                     ritesaliq = Math.Round(ritesaliq, 2, MidpointRounding.AwayFromZero)
                     attesaimpon = ritesaliq.ToString.Substring(0, ritesaliq.ToString.IndexOf(",") + 2)
                     If UBound(Split(ritesaliq, ",")) = 1 Then
-                        If attesaimpon.LastIndexOf(",") = attesaimpon.Length - 2 Then
+                        If ritesaliq.ToString.LastIndexOf(",") = ritesaliq.ToString.Length - 2 Then
                             Span = 10
                             Varesp = "0"
                         ElseIf attesaimpon.LastIndexOf(",") = attesaimpon.Length - 1 Then
@@ -396,7 +397,7 @@ Partial Public Class zDelRicevutaFiscale
 
             varimponoiva = totalespto.ToString.Substring(0, totalespto.ToString.IndexOf(",") + 2)
             If UBound(Split(totalespto, ",")) = 1 Then
-                If varimponoiva.LastIndexOf(",") = varimponoiva.Length - 2 Then
+                If totalespto.ToString.LastIndexOf(",") = totalespto.ToString.Length - 2 Then
                     Span = 10
                     Varesp = "0"
                 ElseIf varimponoiva.LastIndexOf(",") = varimponoiva.Length - 1 Then
@@ -416,7 +417,7 @@ Partial Public Class zDelRicevutaFiscale
             gTotaleImponibile = sispediva + impranoreiva + scadiva + rites10perc
             Attesaimponib = gTotaleImponibile.ToString.Substring(0, gTotaleImponibile.ToString.IndexOf(",") + 2)
             If UBound(Split(gTotaleImponibile, ",")) = 1 Then
-                If Attesaimponib.LastIndexOf(",") = Attesaimponib.Length - 2 Then
+                If gTotaleImponibile.ToString.LastIndexOf(",") = gTotaleImponibile.ToString.Length - 2 Then
                     Span = 10
                     Varesp = "0"
                 ElseIf Attesaimponib.LastIndexOf(",") = Attesaimponib.Length - 1 Then
@@ -436,9 +437,9 @@ Partial Public Class zDelRicevutaFiscale
             ' raises an error and sends control to L0, so nothing below is printed.
             ritesentige = gTotaleImponibile - totalespto + (TextBox15.Text * 1) + (TextBox16.Text * 1) + (TextBox17.Text * 1)
 
-            varimpsospeso = ritesentige.ToString.Substring(0, varimpsospeso.ToString.IndexOf(",") + 2)
+            varimpsospeso = ritesentige.ToString.Substring(0, ritesentige.ToString.IndexOf(",") + 2)
             If UBound(Split(ritesentige, ",")) = 1 Then
-                If varimpsospeso.LastIndexOf(",") = varimpsospeso.Length - 2 Then
+                If ritesentige.ToString.LastIndexOf(",") = ritesentige.ToString.Length - 2 Then
                     Span = 10
                     Varesp = "0"
                 ElseIf varimpsospeso.LastIndexOf(",") = varimpsospeso.Length - 1 Then
@@ -458,7 +459,7 @@ Partial Public Class zDelRicevutaFiscale
 
             TotaleFattura = variva.ToString.Substring(0, variva.ToString.IndexOf(",") + 2)
             If UBound(Split(variva, ",")) = 1 Then
-                If TotaleFattura.LastIndexOf(",") = TotaleFattura.Length - 2 Then
+                If variva.ToString.LastIndexOf(",") = variva.ToString.Length - 2 Then
                     Span = 10
                     Varesp = "0"
                 ElseIf TotaleFattura.LastIndexOf(",") = TotaleFattura.Length - 1 Then
@@ -573,8 +574,11 @@ L0:
             Dim sStackTrace As String = Application.StartupPath & "\Error.log"
             MsgBox(msg)
             File.AppendAllText(sStackTrace, DateTime.Now.Day.ToString + "/" + DateTime.Now.Month.ToString + "/" + DateTime.Now.Year.ToString + " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " + Me.Name.ToString + " - Descrizione Tecnica: " + Err.Description + vbCrLf)
+            If BEPRO_logo IsNot Nothing Then BEPRO_logo.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
         Else
         End If
+        c1font.Dispose() : c2font.Dispose() : c3font.Dispose() : c4font.Dispose() : c5font.Dispose() : c6font.Dispose()
 
 
     End Sub
