@@ -15,7 +15,7 @@ Partial Public Class zDelRicevutaFiscale
                 ' The line's VAT rate picks the summary row in DataGridView2: "Esente" is row 0,
                 ' "4" row 1, "10" row 2 and "20" row 3. Any other text leaves z at 0, so the line
                 ' is subtracted from row 0.
-                Select Case DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value.ToString
+                Select Case DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(6).Value.ToString
                     Case "Esente"
                         z = 0
                         iva = 0
@@ -29,15 +29,15 @@ Partial Public Class zDelRicevutaFiscale
                         z = 3
                         iva = 20
                 End Select
-                ' The line's cell 4 comes off column 0 of summary row z, and cells 6 and 7 come
+                ' The line's cell 5 comes off column 0 of summary row z, and cells 7 and 8 come
                 ' off columns 2 and 3 of that row and off the two grand totals in DataGridView3.
                 ' For example, a row total of 100,00 minus a line of 30,00 leaves 70,00. This must
                 ' run before RemoveAt, because it reads CurrentRow.
-                DataGridView2.Rows(z).Cells(0).Value = DataGridView2.Rows(z).Cells(0).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(4).Value
-                DataGridView2.Rows(z).Cells(2).Value = DataGridView2.Rows(z).Cells(2).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(6).Value
-                DataGridView2.Rows(z).Cells(3).Value = DataGridView2.Rows(z).Cells(3).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value
-                DataGridView3.Rows(0).Cells(0).Value = DataGridView3.Rows(0).Cells(0).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(6).Value
-                DataGridView3.Rows(0).Cells(1).Value = DataGridView3.Rows(0).Cells(1).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value
+                DataGridView2.Rows(z).Cells(0).Value = DataGridView2.Rows(z).Cells(0).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value
+                DataGridView2.Rows(z).Cells(2).Value = DataGridView2.Rows(z).Cells(2).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value
+                DataGridView2.Rows(z).Cells(3).Value = DataGridView2.Rows(z).Cells(3).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(8).Value
+                DataGridView3.Rows(0).Cells(0).Value = DataGridView3.Rows(0).Cells(0).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value
+                DataGridView3.Rows(0).Cells(1).Value = DataGridView3.Rows(0).Cells(1).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(8).Value
 
                 DataGridView1.Rows.RemoveAt(DataGridView1.CurrentRow.Index)
                 ' Once the last line is gone, the totals are reset to "0,00" instead of keeping
@@ -176,6 +176,8 @@ ErrorHandler:
         Reader.Close()
         If objConnection.State = ConnectionState.Open Then objConnection.Close()
 ErrorHandler:
+        If Reader IsNot Nothing AndAlso Not Reader.IsClosed Then Reader.Close()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
         If Err.Number = 0 Then Exit Sub
         MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
         Dim Linea As String
@@ -278,6 +280,7 @@ ErrorHandler:
             MsgBox("Nessun dato da eliminare", MsgBoxStyle.Exclamation)
         End If
 ErrorHandler:
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
         If Err.Number = 0 Then Exit Sub
         MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
         Dim Linea As String
@@ -293,8 +296,7 @@ ErrorHandler:
         End If
     End Sub
     Private Sub TextBox15_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBox15.MouseClick
-        ' Clicking here empties TextBox12 when it shows "0,00".
-        If TextBox12.Text = "0,00" Then TextBox12.Text = ""
+        If TextBox15.Text = "0,00" Then TextBox15.Text = ""
     End Sub
     Private Sub TextBox16_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox16.KeyPress
         If Not IsNumeric(e.KeyChar) And Not Asc(e.KeyChar) = 8 And Not Asc(e.KeyChar) = 44 Then
@@ -302,7 +304,7 @@ ErrorHandler:
         End If
     End Sub
     Private Sub TextBox16_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBox16.MouseClick
-        If TextBox12.Text = "0,00" Then TextBox12.Text = ""
+        If TextBox16.Text = "0,00" Then TextBox16.Text = ""
     End Sub
     Private Sub TextBox17_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox17.KeyPress
         If Not IsNumeric(e.KeyChar) And Not Asc(e.KeyChar) = 8 And Not Asc(e.KeyChar) = 44 Then
@@ -310,7 +312,7 @@ ErrorHandler:
         End If
     End Sub
     Private Sub TextBox17_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBox17.MouseClick
-        If TextBox12.Text = "0,00" Then TextBox12.Text = ""
+        If TextBox17.Text = "0,00" Then TextBox17.Text = ""
     End Sub
 
     Private Sub ComboBox1_KeyPress1(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles ComboBox1.KeyPress
