@@ -273,10 +273,8 @@ errore:
         On Error Resume Next
         Dim xscontotot As Double
         Dim xtotriga As Double
-        ' Unlike the text box handlers, this check compares the discount with the unit price
-        ' alone.
         xscontotot = TextBox14.Text
-        xtotriga = TextBox12.Text
+        xtotriga = TextBox12.Text * 1 * TextBox10.Text
         If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And xscontotot <= xtotriga Then
             Button5.Enabled = True
         Else
@@ -288,10 +286,8 @@ errore:
         On Error Resume Next
         Dim xscontotot As Double
         Dim xtotriga As Double
-        ' Same check as in ComboBox2: the discount is compared with the unit price, not quantity ×
-        ' price.
         xscontotot = TextBox14.Text
-        xtotriga = TextBox12.Text
+        xtotriga = TextBox12.Text * 1 * TextBox10.Text
         If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And xscontotot <= xtotriga Then
             Button5.Enabled = True
         Else
@@ -322,8 +318,11 @@ errore:
             Button6.Enabled = False
         End If
         ' The order matters: aggiornatotali reads the row that inserisciriga has just added.
+        Dim righePrima As Integer = DataGridView1.Rows.Count
         inserisciriga()
-        aggiornatotali()
+        If DataGridView1.Rows.Count > righePrima Then
+            aggiornatotali()
+        End If
     End Sub
 
 
@@ -363,9 +362,10 @@ errore:
 
     Private Sub inserisciriga()
         ' Any failure while building the row shows a message and appends one line to Error.log in
-        ' the application folder. The row added by Rows.Add stays in the grid.
+        ' the application folder. The row added by Rows.Add is taken away again.
         On Error GoTo errore
         Dim spazio
+        Dim righePrima As Integer = DataGridView1.Rows.Count
 
         DataGridView1.Rows.Add(1)
         ' Exactly one comma means the price already has decimals. Otherwise ",00" is appended, so
@@ -408,6 +408,7 @@ errore:
         '--------
 errore:
         If Err.Number <> 0 Then
+            If DataGridView1.Rows.Count > righePrima Then DataGridView1.Rows.RemoveAt(DataGridView1.Rows.Count - 1)
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             File.AppendAllText(Application.StartupPath & "\Error.log", DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
         Else
