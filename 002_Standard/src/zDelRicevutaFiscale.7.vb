@@ -350,6 +350,9 @@ errGestisci:
             File.AppendAllText(sFileName, Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - " & "Descrizione Tecnica: " & Err.Description & vbCrLf)
 
         End If
+        If scarico0 IsNot Nothing AndAlso Not scarico0.IsClosed Then scarico0.Close()
+        If scarico IsNot Nothing AndAlso Not scarico.IsClosed Then scarico.Close()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
     End Sub
     Private Sub ComboBox8_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboBox8.SelectedIndexChanged
         Button3.Enabled = True
