@@ -130,6 +130,9 @@ L0:
 
     Private Sub Button7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button7.Click
         Dim CuntRec As Integer
+        If PrintPreviewDialog1 IsNot Nothing Then
+            PrintPreviewDialog1.Dispose()
+        End If
 
         ' A MaxLength of 36 selects the PrintDocument2 layout, which counts one line per grid row.
         If ((TextBox11.MaxLength) = 36) Then
