@@ -514,6 +514,38 @@ Public Class Fatture
         Next
     End Sub
 
+    ' Cancella Ricevuta Fiscale, its preview printed: a receipt of 1 × 12,34 at 22 % prints the amount due as
+    ' 12,34 and every other amount with two decimals, none with a third.
+    <Test>
+    Public Sub DelRicevutaFiscaleStampaIlTotaleConDueDecimali()
+        StampaRicevutaDaCancellare(False)
+    End Sub
+
+    <Test>
+    Public Sub zDelRicevutaFiscaleStampaIlTotaleConDueDecimali()
+        StampaRicevutaDaCancellare(True)
+    End Sub
+
+    Private Sub StampaRicevutaDaCancellare(ByVal remoto As Boolean)
+        Dim pdf As String() = {}
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Try
+            Dim form As Form = ApriLavoro(principale, remoto, messaggi, DatiSocietari & DueClienti & Tabelle & UnaRicevuta.Replace("1,'Montatura','pz',2,100,0.22,0,'',100", "1,'Montatura','pz',1,12.34,0.22,0,'',12.34"), "ToolStripMenuItem20", "DelRicevutaFiscale")
+            ScegliDocumento(form)
+            pdf = StampaPdf(Sub() Clic(form, "Button7")) ' ANTEPRIMA RIC. FISC., then its Stampa
+            Assert.AreEqual(0, messaggi.Count, String.Join(" / ", messaggi))
+        Finally
+            Esci(principale)
+        End Try
+        NessunErrore()
+        Assert.AreEqual(1, pdf.Length, "PDF")
+        ' The amount due closes the line of the totals.
+        Dim testo As String = TestoPdf(pdf(0))
+        StringAssert.IsMatch("(?m)0,00 +12,34$", testo)
+        StringAssert.DoesNotMatch(",[0-9]{3}\b", testo)
+    End Sub
+
     ' Lista Ricevute Fiscali: the list shows receipt 1 of March 2025 with its client's surname and name, a
     ' click on it shows the receipt, and its preview is printed.
     <Test>
