@@ -46,6 +46,7 @@ Partial Public Class AggiornamentoListini
         ' counted.
         Dim xConnection As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & PATH & ";Extended Properties=""text;HDR=Yes;FMT=Delimited(;)""")
 
+        Try
         If xConnection.State = ConnectionState.Closed Then
             xConnection.Open()
         End If
@@ -229,10 +230,11 @@ Partial Public Class AggiornamentoListini
             DR.Close()
         End If
 
-
+        Finally
         If xConnection.State = ConnectionState.Open Then
             xConnection.Close()
         End If
+        End Try
 
         ' The local connection is closed here even if it was open on entry.
         If objConnectionLOC.State = ConnectionState.Open Then
@@ -294,98 +296,98 @@ Partial Public Class AggiornamentoListini
 
 
     Private Sub BackgroundWorker1_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker1.DoWork
-        WebBrowser1.Navigate("http://luxonline.luxottica.com/webapp/wcs/stores/servlet/LogonForm?storeId=10001&langId=-4")
+        Me.Invoke(New MethodInvoker(Sub() WebBrowser1.Navigate("http://luxonline.luxottica.com/webapp/wcs/stores/servlet/LogonForm?storeId=10001&langId=-4")))
         CaricaDatiLuxottica()
     End Sub
 
     Private Sub BackgroundWorker2_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker2.DoWork
-        WebBrowser2.Navigate("www.safilo.com/bbs")
+        Me.Invoke(New MethodInvoker(Sub() WebBrowser2.Navigate("www.safilo.com/bbs")))
         CaricaDatiSafilo()
     End Sub
 
     Private Sub BackgroundWorker3_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker3.DoWork
-        WebBrowser3.Navigate("http://saleseu.marcolin.com")
+        Me.Invoke(New MethodInvoker(Sub() WebBrowser3.Navigate("http://saleseu.marcolin.com")))
         CaricaDatiMarcolin()
     End Sub
 
     Private Sub BackgroundWorker4_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker4.DoWork
-        WebBrowser4.Navigate("http://marchon1.com/catalogViewer.nsf/CatalogHome?OpenForm")
+        Me.Invoke(New MethodInvoker(Sub() WebBrowser4.Navigate("http://marchon1.com/catalogViewer.nsf/CatalogHome?OpenForm")))
         CaricaDatiMarchon()
     End Sub
 
 
     Private Sub BackgroundWorker6_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker6.DoWork
-        WebBrowser6.Navigate("http://www.derigo.com/ita/")
+        Me.Invoke(New MethodInvoker(Sub() WebBrowser6.Navigate("http://www.derigo.com/ita/")))
         CaricaDatiDerigo()
     End Sub
 
     Private Sub BackgroundWorker18_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker18.DoWork
-        WebBrowser18.Navigate("http://www.sover.it/")
+        Me.Invoke(New MethodInvoker(Sub() WebBrowser18.Navigate("http://www.sover.it/")))
         CaricaDatiSover()
     End Sub
 
     Private Sub BackgroundWorker7_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker7.DoWork
-        WebBrowser7.Navigate("http://www.fromangroup.it/")
+        Me.Invoke(New MethodInvoker(Sub() WebBrowser7.Navigate("http://www.fromangroup.it/")))
         CaricaDatiFromangroup()
     End Sub
 
     Private Sub BackgroundWorker5_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker5.DoWork
-        WebBrowser5.Navigate("http://www.polar.it/")
+        Me.Invoke(New MethodInvoker(Sub() WebBrowser5.Navigate("http://www.polar.it/")))
         CaricaDatiPolar()
     End Sub
 
     Private Sub BackgroundWorker8_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker8.DoWork
-        WebBrowser8.Navigate("http://www.visibilia.com/")
+        Me.Invoke(New MethodInvoker(Sub() WebBrowser8.Navigate("http://www.visibilia.com/")))
         CaricaDatiVisibilia()
     End Sub
 
     Private Sub BackgroundWorker9_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker9.DoWork
-        WebBrowser9.Navigate("http://www.allison.it/")
+        Me.Invoke(New MethodInvoker(Sub() WebBrowser9.Navigate("http://www.allison.it/")))
         CaricaDatiAllison()
     End Sub
 
 
     Private Sub BackgroundWorker10_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker10.DoWork
-        WebBrowser10.Navigate("http://congliocchi.it/")
+        Me.Invoke(New MethodInvoker(Sub() WebBrowser10.Navigate("http://congliocchi.it/")))
         CaricaDatiCibavision()
     End Sub
 
     Private Sub BackgroundWorker11_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker11.DoWork
-        WebBrowser11.Navigate("http://www.italiaindependent.com/it")
+        Me.Invoke(New MethodInvoker(Sub() WebBrowser11.Navigate("http://www.italiaindependent.com/it")))
         CaricaDatiItaliaIndipendent()
 
     End Sub
 
     Private Sub BackgroundWorker12_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker12.DoWork
-        WebBrowser12.Navigate("http://www.inottica.com/")
+        Me.Invoke(New MethodInvoker(Sub() WebBrowser12.Navigate("http://www.inottica.com/")))
         CaricaDatiInottica()
 
     End Sub
 
     Private Sub BackgroundWorker13_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker13.DoWork
-        WebBrowser13.Navigate("http://www.polaroideyewear.com/it/")
+        Me.Invoke(New MethodInvoker(Sub() WebBrowser13.Navigate("http://www.polaroideyewear.com/it/")))
         CaricaDatiPolaroid()
     End Sub
 
 
     Private Sub BackgroundWorker14_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker14.DoWork
-        WebBrowser14.Navigate("http://www.silhouette.com/ch/it/home/")
+        Me.Invoke(New MethodInvoker(Sub() WebBrowser14.Navigate("http://www.silhouette.com/ch/it/home/")))
         CaricaDatiSilhouette()
     End Sub
 
     Private Sub BackgroundWorker15_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker15.DoWork
-        WebBrowser15.Navigate("http://www.vegaoptic.it/")
+        Me.Invoke(New MethodInvoker(Sub() WebBrowser15.Navigate("http://www.vegaoptic.it/")))
         CaricaDatiVega()
     End Sub
 
 
     Private Sub BackgroundWorker16_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker16.DoWork
-        WebBrowser16.Navigate("http://www.muller32.it/")
+        Me.Invoke(New MethodInvoker(Sub() WebBrowser16.Navigate("http://www.muller32.it/")))
         CaricaDatiMuller32()
     End Sub
 
     Private Sub BackgroundWorker17_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker17.DoWork
-        WebBrowser17.Navigate("http://www.diesseocchiali.com/")
+        Me.Invoke(New MethodInvoker(Sub() WebBrowser17.Navigate("http://www.diesseocchiali.com/")))
         CaricaDatiDiesse()
     End Sub
 
@@ -413,7 +415,7 @@ Partial Public Class AggiornamentoListini
     End Sub
 
     Private Sub BackgroundWorker19_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker19.DoWork
-        WebBrowser19.Navigate("http://www.oakley.it/")
+        Me.Invoke(New MethodInvoker(Sub() WebBrowser19.Navigate("http://www.oakley.it/")))
         CaricaDatiOakley()
     End Sub
     Private Sub Button74_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button74.Click
@@ -465,7 +467,7 @@ Partial Public Class AggiornamentoListini
 
         oRead = File.OpenText(PercorsoFile)
 
-
+        Try
         While (oRead.Peek() <> -1)
             stringa = oRead.ReadLine
 
@@ -477,8 +479,8 @@ Partial Public Class AggiornamentoListini
 
             ' Fixed-width layout: barcode at 20 (12 characters), code at 13, model at 32, line at
             ' 45, colour at 52, bridge at 67, size at 69 and temple at 71. The price fields read
-            ' up to position 97, so a line over 70 characters must be at least 98 long.
-            If stringa.Length > 70 Then
+            ' up to position 97, so only a line at least 98 long is read.
+            If stringa.Length > 97 Then
                 CODBAR = stringa.Substring(20, 12)
                 Modello = stringa.Substring(32, 10).ToString.TrimEnd(" ").Replace("'", "''")
                 Colore = stringa.Substring(52, 6).ToString.TrimEnd(" ").Replace("'", "''")
@@ -505,8 +507,10 @@ Partial Public Class AggiornamentoListini
             End If
 
         End While
+        Finally
         ' The reader is closed before the connection so the file handle is released.
         oRead.Close()
+        End Try
 
         If objConnectionLOC.State = ConnectionState.Open Then
             objConnectionLOC.Close()
