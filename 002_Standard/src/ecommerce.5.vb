@@ -324,13 +324,12 @@ Partial Public Class ecommerce
         Dim newcommand2 = New MySqlCommand(SQLQ, mysqlconn)
         Dim mydatareader2 = newcommand2.ExecuteReader
         Dim Inf As String
-        mydatareader2.Read()
         ' The VAT rate is read from the category name. For example, "IVA 22%" becomes "22" and
-        ' then 22. A name with other text makes Int throw before the check below runs.
-        Inf = Int(mydatareader2.Item(3).ToString.Replace("IVA ", "").Replace("%", ""))
+        ' then 22. A name with other text, or no category row, gives 0.
+        If mydatareader2.Read() Then Inf = mydatareader2.Item(3).ToString.Replace("IVA ", "").Replace("%", "")
         mydatareader2.Close()
 
-        If Not (IsNumeric(Inf)) Then Inf = 0
+        If Not (IsNumeric(Inf)) Then Inf = 0 Else Inf = Int(Inf)
 
         If mysqlconn.State = ConnectionState.Open Then mysqlconn.Close()
         Return Inf
