@@ -131,6 +131,47 @@ Public Class Listini
         Assert.AreEqual("LuxOttica|00000000", Sqlite("Database.mdb", "SELECT Listino,Data FROM DateListini"))
     End Sub
 
+    ' The fixed-width lists of LookOcchiali, Safilo, Marcolin and Oakley, each with an article whose
+    ' line ends before its prices: that line is passed over, the article after it imported.
+    <Test>
+    Public Sub AggiornamentoListiniTracciatiFissiSaltanoLaRigaSenzaPrezzi()
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Dim cartella As String = NuovaCartella()
+        Dim look As String = Path.Combine(cartella, "Look.txt")
+        File.WriteAllLines(look, {Tracciato(0, "LK200-C2", 19, "8050000000024", 32, "LK200", 46, "AVANA", 67, "52", 70, "18", 72, "145", 77, "LKV"),
+                                  Tracciato(0, "LK100-C1", 19, "8050000000017", 32, "LK100", 46, "NERO", 67, "50", 70, "20", 72, "140", 77, "LKV", 83, "00004550", 91, "00009900")})
+        Dim safilo As String = Path.Combine(cartella, "Safilo.saf")
+        File.WriteAllLines(safilo, {"LISTINO SAFILO",
+                                    Tracciato(19, "805000000010", 32, "SF300", 52, "AVANA", 67, "53", 69, "18", 71, "140", 77, "CARRER"),
+                                    Tracciato(19, "805000000003", 32, "SF200", 52, "NERO", 67, "51", 69, "19", 71, "145", 77, "CARRER", 83, "00006000", 91, "00012900", 99, "V")})
+        Dim marcolin As String = Path.Combine(cartella, "Marcolin.txt")
+        File.WriteAllLines(marcolin, {Tracciato(0, "MA5002-C2", 19, "8050000000055", 46, "MA500", 52, "BLU", 67, "54", 69, "17", 71, "140", 74, "V", 77, "MA"),
+                                      Tracciato(0, "MA5001-C1", 19, "8050000000048", 46, "MA500", 52, "GRIGIO", 67, "54", 69, "17", 71, "140", 74, "V", 77, "MA", 83, "00003000", 91, "00007900")})
+        Dim oakley As String = Path.Combine(cartella, "Oakley.dat")
+        File.WriteAllLines(oakley, {Tracciato(13, "OX8047", 20, "888392000002", 32, "OX8047", 45, "OAKLEY", 52, "NERO", 67, "18", 69, "55", 71, "139"),
+                                    Tracciato(13, "OX8046", 20, "888392000001", 32, "OX8046", 45, "OAKLEY", 52, "NERO", 67, "18", 69, "55", 71, "139", 83, "000080", 90, "50001600")})
+        Sqlite("Database.mdb", "UPDATE PermessoListini SET PassList='TORVALIO33' WHERE ID=1")
+        Dim risposte As Timer = Rispondi("")
+        Try
+            Premi(principale, "AggiornamentoListiniToolStripMenuItem")
+            Dim form As Form = Modulo("AggiornamentoListini")
+            Importa(form, "TabPage21", "BackgroundWorker20", look, "Button100", "TextBox55", "Button101")
+            Assert.AreEqual("Listini LookOcchiali Aggiornati!", messaggi.Last())
+            Importa(form, "TabPage3", "BackgroundWorker2", safilo, "Button6", "TextBox9", "Button7")
+            Assert.AreEqual("Listini Safilo Aggiornati!", messaggi.Last())
+            Importa(form, "TabPage2", "BackgroundWorker3", marcolin, "Button11", "TextBox11", "Button13")
+            Assert.AreEqual("Listini Marcolin Aggiornati!", messaggi.Last())
+            Importa(form, "TabPage20", "BackgroundWorker19", oakley, "Button74", "TextBox51", "Button75")
+            Assert.AreEqual("Listini Oakley Aggiornati!", messaggi.Last())
+        Finally
+            risposte.Stop()
+            Esci(principale)
+        End Try
+        Assert.AreEqual("LookOcchiali|8050000000017|45.5|99.0" & vbLf & "Marcolin|8050000000048|30.0|79.0" & vbLf & "Oakley|888392000001|80.5|160.0" & vbLf & "Safilo|805000000003|60.0|129.0",
+                        Sqlite("Upgrade.mdb", "SELECT Fornitore,CODBAR,PrezzoA,PrezzoV FROM Listini ORDER BY Fornitore"))
+    End Sub
+
     ' Merce > Sfoglia Listini lists Listini, by supplier, in the table's columns.
     <Test>
     Public Sub SfogliaListiniMostraIListiniDeiFornitori()
@@ -166,6 +207,15 @@ Public Class Listini
         NuovaCartella = Path.Combine(Application.StartupPath, "Listini")
         If Directory.Exists(NuovaCartella) Then Directory.Delete(NuovaCartella, True)
         Directory.CreateDirectory(NuovaCartella)
+    End Function
+
+    ' A fixed-width line: each text written at its offset, on spaces.
+    Private Shared Function Tracciato(ByVal ParamArray campi As Object()) As String
+        Dim riga As Char() = New String(" "c, 120).ToCharArray()
+        For i As Integer = 0 To campi.Length - 1 Step 2
+            CStr(campi(i + 1)).CopyTo(0, riga, CInt(campi(i)), CStr(campi(i + 1)).Length)
+        Next
+        Return New String(riga).TrimEnd()
     End Function
 
     Private Shared Sub Riga(ByVal foglio As NPOI.SS.UserModel.ISheet, ByVal numero As Integer, ByVal ParamArray valori As Object())
