@@ -520,6 +520,31 @@ Public Class Marketing
         Assert.AreEqual("occhiale.png|product", NegozioLeggi("SELECT CONCAT_WS('|',f.file_name,f.file_type) FROM negozio_hikashop_file f JOIN negozio_hikashop_product p ON p.product_id=f.file_ref_id WHERE p.product_code='8001'"))
     End Sub
 
+    ' e-commerce: a product of the shop whose VAT category is not named "IVA n%" (an exempt one) is
+    ' listed at its price with no VAT added, and shows VAT 0 when chosen.
+    <Test>
+    Public Sub EcommerceProdottoConIvaEsente()
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Try
+            NegozioOnlineVuoto()
+            NegozioEsegui("INSERT INTO negozio_hikashop_category (category_type,category_name,category_published) VALUES ('tax','Esente IVA',1);" &
+                          "INSERT INTO negozio_hikashop_product (product_name,product_description,product_quantity,product_code,product_tax_id,product_sort_price) SELECT 'Montatura Rossa','',2,'8001',category_id,50 FROM negozio_hikashop_category WHERE category_name='Esente IVA';" &
+                          "INSERT INTO negozio_hikashop_product_category (category_id,product_id) SELECT category_id,LAST_INSERT_ID() FROM negozio_hikashop_category WHERE category_name='Categorie'")
+            Dim shop As Form = ApriNegozio(principale, messaggi)
+            CType(Casella(shop, "Button3"), Button).PerformClick() ' the online list, synchronized
+            Assert.AreEqual("Prodotti trovati : 1", messaggi.Last())
+            Dim online As DataGridView = Casella(shop, "DataGridViewOnline")
+            Assert.AreEqual(1, online.RowCount)
+            Assert.AreEqual("Montatura Rossa", online.Rows(0).Cells(3).Value)
+            Assert.AreEqual(50D, CDec(online.Rows(0).Cells(6).Value))
+            Evento(online, "OnSelectionChanged", EventArgs.Empty)
+            Assert.AreEqual("0", Casella(shop, "ComboBox4").Text)
+        Finally
+            Esci(principale)
+        End Try
+    End Sub
+
     ' Ordinazioni > e-commerce opened and connected to the shop's database on MariaDB. Login checks the
     ' account on the maker's server, which can't be had: the test begins behind it, with the shop's
     ' settings it would load, at the connection it then makes.
