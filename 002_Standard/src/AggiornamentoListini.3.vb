@@ -17,7 +17,8 @@ Partial Public Class AggiornamentoListini
     ''' </summary>
     Private Sub AggiornaDB()
         ' The calls run one after another in this order. An exception thrown by one skips every
-        ' supplier after it.
+        ' supplier after it; the local connection is closed all the same.
+        Try
         TabLuxOttica()
         TabSafilo()
         TabMarcolin()
@@ -42,6 +43,9 @@ Partial Public Class AggiornamentoListini
         TabKering()
         TabVespa()
         TabTreviColiseum()
+        Finally
+            If objConnectionLOC.State = ConnectionState.Open Then objConnectionLOC.Close()
+        End Try
     End Sub
 
 End Class
