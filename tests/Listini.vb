@@ -131,8 +131,8 @@ Public Class Listini
         Assert.AreEqual("LuxOttica|00000000", Sqlite("Database.mdb", "SELECT Listino,Data FROM DateListini"))
     End Sub
 
-    ' The fixed-width lists of LookOcchiali, Safilo, Marcolin and Oakley, each with an article whose
-    ' line ends before its prices: that line is passed over, the article after it imported.
+    ' The fixed-width lists of LookOcchiali, Safilo, Marcolin, Oakley and LuxOttica, each with an
+    ' article whose line ends before its prices: that line is passed over, the next one imported.
     <Test>
     Public Sub AggiornamentoListiniTracciatiFissiSaltanoLaRigaSenzaPrezzi()
         Dim messaggi As New List(Of String)
@@ -151,6 +151,10 @@ Public Class Listini
         Dim oakley As String = Path.Combine(cartella, "Oakley.dat")
         File.WriteAllLines(oakley, {Tracciato(13, "OX8047", 20, "888392000002", 32, "OX8047", 45, "OAKLEY", 52, "NERO", 67, "18", 69, "55", 71, "139"),
                                     Tracciato(13, "OX8046", 20, "888392000001", 32, "OX8046", 45, "OAKLEY", 52, "NERO", 67, "18", 69, "55", 71, "139", 83, "000080", 90, "50001600")})
+        Dim lux As String = Path.Combine(cartella, "Lux.dat")
+        File.WriteAllLines(lux, {"LISTINO LUXOTTICA",
+                                 Tracciato(0, "0PO3093", 9, "52", 13, "902", 19, "0805367200002", 45, "VISTA", 67, "52", 69, "20", 71, "145"),
+                                 Tracciato(0, "0PO3092", 9, "50", 13, "901", 19, "0805367200001", 45, "VISTA", 67, "50", 69, "21", 71, "145", 86, "09550", 94, "19900")})
         Sqlite("Database.mdb", "UPDATE PermessoListini SET PassList='TORVALIO33' WHERE ID=1")
         Dim risposte As Timer = Rispondi("")
         Try
@@ -164,11 +168,13 @@ Public Class Listini
             Assert.AreEqual("Listini Marcolin Aggiornati!", messaggi.Last())
             Importa(form, "TabPage20", "BackgroundWorker19", oakley, "Button74", "TextBox51", "Button75")
             Assert.AreEqual("Listini Oakley Aggiornati!", messaggi.Last())
+            Importa(form, "TabPage1", "BackgroundWorker1", lux, "Button3", "TextBox5", "Button1")
+            Assert.AreEqual("Listini LuxOttica Aggiornati!", messaggi.Last())
         Finally
             risposte.Stop()
             Esci(principale)
         End Try
-        Assert.AreEqual("LookOcchiali|8050000000017|45.5|99.0" & vbLf & "Marcolin|8050000000048|30.0|79.0" & vbLf & "Oakley|888392000001|80.5|160.0" & vbLf & "Safilo|805000000003|60.0|129.0",
+        Assert.AreEqual("LookOcchiali|8050000000017|45.5|99.0" & vbLf & "LuxOttica|805367200001|95.5|199.0" & vbLf & "Marcolin|8050000000048|30.0|79.0" & vbLf & "Oakley|888392000001|80.5|160.0" & vbLf & "Safilo|805000000003|60.0|129.0",
                         Sqlite("Upgrade.mdb", "SELECT Fornitore,CODBAR,PrezzoA,PrezzoV FROM Listini ORDER BY Fornitore"))
     End Sub
 
