@@ -122,7 +122,7 @@ Partial Public Class zDelFatturaR
         ' Paging rule: a page that is not the last takes the next 20 rows after ENDC, and the last
         ' page takes everything from ENDC up to NumeroRighe. With 45 rows and 3 pages, the pages
         ' show rows 0-19, 20-39 and 40-44.
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             STARTC = ENDC
             ENDC = NumeroRighe
         Else
@@ -166,7 +166,7 @@ Partial Public Class zDelFatturaR
             End If
         Next
         'Totali
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             Dim IMPONE1 As Double = 0
             Dim IMPONE2 As Double = 0
             Dim IMPONE3 As Double = 0
@@ -220,7 +220,7 @@ Partial Public Class zDelFatturaR
                     If UBound(xa) = 1 Then
                         If TOTFORMATTATO.LastIndexOf(",") = TOTFORMATTATO.Length - 2 Then
                             X = 10
-                            y = "0"
+                            If CStr(IMPONE1).LastIndexOf(",") = CStr(IMPONE1).Length - 2 Then y = "0" Else y = ""
                         ElseIf TOTFORMATTATO.LastIndexOf(",") = TOTFORMATTATO.Length - 1 Then
                             X = 20
                             y = "00"
@@ -247,7 +247,7 @@ Partial Public Class zDelFatturaR
                     If UBound(ya) = 1 Then
                         If TOTFORMATTATO2.LastIndexOf(",") = TOTFORMATTATO2.Length - 2 Then
                             X = 10
-                            y = "0"
+                            If CStr(IMPONE2).LastIndexOf(",") = CStr(IMPONE2).Length - 2 Then y = "0" Else y = ""
                         ElseIf TOTFORMATTATO2.LastIndexOf(",") = TOTFORMATTATO2.Length - 1 Then
                             X = 20
                             y = "00"
@@ -273,7 +273,7 @@ Partial Public Class zDelFatturaR
                     If UBound(za) = 1 Then
                         If TOTFORMATTATO3.LastIndexOf(",") = TOTFORMATTATO3.Length - 2 Then
                             X = 10
-                            y = "0"
+                            If CStr(IVALORE2).LastIndexOf(",") = CStr(IVALORE2).Length - 2 Then y = "0" Else y = ""
                         ElseIf TOTFORMATTATO3.LastIndexOf(",") = TOTFORMATTATO3.Length - 1 Then
                             X = 20
                             y = "00"
@@ -294,7 +294,7 @@ Partial Public Class zDelFatturaR
                     If UBound(wa) = 1 Then
                         If TOTFORMATTATO4.LastIndexOf(",") = TOTFORMATTATO4.Length - 2 Then
                             X = 10
-                            y = "0"
+                            If CStr(IMPONE3).LastIndexOf(",") = CStr(IMPONE3).Length - 2 Then y = "0" Else y = ""
                         ElseIf TOTFORMATTATO4.LastIndexOf(",") = TOTFORMATTATO4.Length - 1 Then
                             X = 20
                             y = "00"
@@ -318,7 +318,7 @@ Partial Public Class zDelFatturaR
                     If UBound(va) = 1 Then
                         If TOTRITFORMATTATO.LastIndexOf(",") = TOTRITFORMATTATO.Length - 2 Then
                             X = 10
-                            y = "0"
+                            If CStr(IVALORE3).LastIndexOf(",") = CStr(IVALORE3).Length - 2 Then y = "0" Else y = ""
                         ElseIf TOTRITFORMATTATO.LastIndexOf(",") = TOTRITFORMATTATO.Length - 1 Then
                             X = 20
                             y = "00"
@@ -338,7 +338,7 @@ Partial Public Class zDelFatturaR
                     If UBound(vb) = 1 Then
                         If TOTFORMATTATO6.LastIndexOf(",") = TOTFORMATTATO6.Length - 2 Then
                             X = 10
-                            y = "0"
+                            If CStr(IMPONE4).LastIndexOf(",") = CStr(IMPONE4).Length - 2 Then y = "0" Else y = ""
                         ElseIf TOTFORMATTATO6.LastIndexOf(",") = TOTFORMATTATO6.Length - 1 Then
                             X = 20
                             y = "00"
@@ -361,7 +361,7 @@ Partial Public Class zDelFatturaR
                     If UBound(vc) = 1 Then
                         If TOTFORMATTATO8.LastIndexOf(",") = TOTFORMATTATO8.Length - 2 Then
                             X = 10
-                            y = "0"
+                            If CStr(IVALORE4).LastIndexOf(",") = CStr(IVALORE4).Length - 2 Then y = "0" Else y = ""
                         ElseIf TOTFORMATTATO8.LastIndexOf(",") = TOTFORMATTATO8.Length - 1 Then
                             X = 20
                             y = "00"
@@ -384,7 +384,7 @@ Partial Public Class zDelFatturaR
             If UBound(vd) = 1 Then
                 If TOTFORMATTATOt.LastIndexOf(",") = TOTFORMATTATOt.Length - 2 Then
                     X = 10
-                    y = "0"
+                    If CStr(ITOTALE).LastIndexOf(",") = CStr(ITOTALE).Length - 2 Then y = "0" Else y = ""
                 ElseIf TOTFORMATTATOt.LastIndexOf(",") = TOTFORMATTATOt.Length - 1 Then
                     X = 20
                     y = "00"
@@ -406,7 +406,7 @@ Partial Public Class zDelFatturaR
             If UBound(ve) = 1 Then
                 If TOTFORMATTATO10.LastIndexOf(",") = TOTFORMATTATO10.Length - 2 Then
                     X = 10
-                    y = "0"
+                    If CStr(TOTALE).LastIndexOf(",") = CStr(TOTALE).Length - 2 Then y = "0" Else y = ""
                 ElseIf TOTFORMATTATO10.LastIndexOf(",") = TOTFORMATTATO10.Length - 1 Then
                     X = 20
                     y = "00"
@@ -425,12 +425,12 @@ Partial Public Class zDelFatturaR
             ' + 0 = 24. CDbl reads the text in the current culture, and empty or non-numeric text
             ' raises an error that jumps to L0, so the totals after this point are not drawn.
             TOTALEDOVUTO = TOTALE - ITOTALE + CDbl(TextBox15.Text) * 1 + CDbl(TextBox16.Text) * 1 + CDbl(TextBox17.Text) * 1
-            TOTFORMATTATO12 = TOTALEDOVUTO.ToString.Substring(0, TOTFORMATTATO12.ToString.IndexOf(",") + 2)
+            TOTFORMATTATO12 = TOTALEDOVUTO.ToString.Substring(0, TOTALEDOVUTO.ToString.IndexOf(",") + 2)
             Dim vg() As String = Split(TOTALEDOVUTO, ",")
             If UBound(vg) = 1 Then
                 If TOTFORMATTATO12.LastIndexOf(",") = TOTFORMATTATO12.Length - 2 Then
                     X = 10
-                    y = "0"
+                    If CStr(TOTALEDOVUTO).LastIndexOf(",") = CStr(TOTALEDOVUTO).Length - 2 Then y = "0" Else y = ""
                 ElseIf TOTFORMATTATO12.LastIndexOf(",") = TOTFORMATTATO12.Length - 1 Then
                     X = 20
                     y = "00"
@@ -451,7 +451,7 @@ Partial Public Class zDelFatturaR
             If UBound(vf) = 1 Then
                 If TOTFORMATTATO11.LastIndexOf(",") = TOTFORMATTATO11.Length - 2 Then
                     X = 10
-                    y = "0"
+                    If CStr(iimp5).LastIndexOf(",") = CStr(iimp5).Length - 2 Then y = "0" Else y = ""
                 ElseIf TOTFORMATTATO11.LastIndexOf(",") = TOTFORMATTATO11.Length - 1 Then
                     X = 20
                     y = "00"
@@ -545,14 +545,28 @@ Partial Public Class zDelFatturaR
             NumPagParziale += 1
         End If
 
-        ' The connection is closed only on this path. After an error, control jumps to L0 and the
-        ' connection stays open.
+' After an error, HasMorePages keeps its default of False, so printing ends with the partial page.
+L0:
+        ' Both paths close the readers and the connection and free the fonts of the page.
+        If Not rsp Is Nothing AndAlso Not rsp.IsClosed Then rsp.Close()
+        If Not reader Is Nothing AndAlso Not reader.IsClosed Then reader.Close()
         If objConnection.State = ConnectionState.Open Then
             objConnection.Close()
         End If
-' After an error, HasMorePages keeps its default of False, so printing ends with the partial page.
-L0:
+        FONT8.Dispose()
+        FONT10.Dispose()
+        FONT11B.Dispose()
+        FONT11.Dispose()
+        FONT16B.Dispose()
+        FONT7B.Dispose()
         If Err.Number <> 0 Then
+            ' The paging state is reset as at the end of a job, so the next print starts again at page 1.
+            STARTC = 0
+            ENDC = 0
+            NumPagParziale = 1
+            NumeroRighe = DataGridView1.Rows.Count
+            NumPagine = 1 + Int((DataGridView1.Rows.Count / 20) - 0.01)
+            RIGHEfatte = 0
             MsgBox("Unexpected error" & Err.Number.ToString() & " in Form " & Me.Name.ToString() & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim ErrFile As String = Application.StartupPath & "\Error.log"
             ' Each error appends one line with the date, time, error number, Erl and description
