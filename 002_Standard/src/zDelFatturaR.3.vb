@@ -168,9 +168,9 @@ Partial Public Class zDelFatturaR
                     RIGHEfatte += 1
                 Else
                     ' A long description is cut into chunks of 35 characters. For example, a
-                    ' 50-character text gives Int(50 / 36) + 1 = 2 chunks: 35 characters, then
+                    ' 50-character text gives Int(50 / 35) + 1 = 2 chunks: 35 characters, then
                     ' the remaining 15.
-                    Dim Frazioni As Integer = Int(Me.DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length / 36) + 1
+                    Dim Frazioni As Integer = Int(Me.DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length / 35) + 1
                     Dim Caratteri As Integer = 0
                     Dim Fx As Integer
                     For Fx = 0 To Frazioni - 1
@@ -275,7 +275,7 @@ Partial Public Class zDelFatturaR
                     If UBound(Split(FP1, ",")) = 1 Then
                         If St3.LastIndexOf(",") = St3.Length - 2 Then
                             X = 10
-                            Y = "0"
+                            If CStr(FP1).LastIndexOf(",") = CStr(FP1).Length - 2 Then Y = "0" Else Y = ""
                         ElseIf St3.LastIndexOf(",") = St3.Length - 1 Then
                             X = 20
                             Y = "00"
@@ -299,7 +299,7 @@ Partial Public Class zDelFatturaR
                     If UBound(Split(FP2, ",")) = 1 Then
                         If St3.LastIndexOf(",") = St3.Length - 2 Then
                             X = 10
-                            Y = "0"
+                            If CStr(FP2).LastIndexOf(",") = CStr(FP2).Length - 2 Then Y = "0" Else Y = ""
                         ElseIf St3.LastIndexOf(",") = St3.Length - 1 Then
                             X = 20
                             Y = "00"
@@ -322,7 +322,7 @@ Partial Public Class zDelFatturaR
                     If UBound(Split(Castelletto2, ",")) = 1 Then
                         If St4.LastIndexOf(",") = St4.Length - 2 Then
                             X = 10
-                            Y = "0"
+                            If CStr(Castelletto2).LastIndexOf(",") = CStr(Castelletto2).Length - 2 Then Y = "0" Else Y = ""
                         ElseIf St4.LastIndexOf(",") = St4.Length - 1 Then
                             X = 20
                             Y = "00"
@@ -339,7 +339,7 @@ Partial Public Class zDelFatturaR
                     If UBound(Split(FP3, ",")) = 1 Then
                         If St3.LastIndexOf(",") = St3.Length - 2 Then
                             X = 10
-                            Y = "0"
+                            If CStr(FP3).LastIndexOf(",") = CStr(FP3).Length - 2 Then Y = "0" Else Y = ""
                         ElseIf St3.LastIndexOf(",") = St3.Length - 1 Then
                             X = 20
                             Y = "00"
@@ -360,7 +360,7 @@ Partial Public Class zDelFatturaR
                     If UBound(Split(Castelletto3, ",")) = 1 Then
                         If St5.LastIndexOf(",") = St5.Length - 2 Then
                             X = 10
-                            Y = "0"
+                            If CStr(Castelletto3).LastIndexOf(",") = CStr(Castelletto3).Length - 2 Then Y = "0" Else Y = ""
                         ElseIf St5.LastIndexOf(",") = St5.Length - 1 Then
                             X = 20
                             Y = "00"
@@ -377,7 +377,7 @@ Partial Public Class zDelFatturaR
                     If UBound(Split(St3, ",")) = 1 Then
                         If St3.LastIndexOf(",") = St3.Length - 2 Then
                             X = 10
-                            Y = "0"
+                            If CStr(FP4).LastIndexOf(",") = CStr(FP4).Length - 2 Then Y = "0" Else Y = ""
                         ElseIf St3.LastIndexOf(",") = St3.Length - 1 Then
                             X = 20
                             Y = "00"
@@ -398,7 +398,7 @@ Partial Public Class zDelFatturaR
                     If UBound(Split(Castelletto4, ",")) = 1 Then
                         If St6.LastIndexOf(",") = St6.Length - 2 Then
                             X = 10
-                            Y = "0"
+                            If CStr(Castelletto4).LastIndexOf(",") = CStr(Castelletto4).Length - 2 Then Y = "0" Else Y = ""
                         ElseIf St6.LastIndexOf(",") = St6.Length - 1 Then
                             X = 20
                             Y = "00"
@@ -421,7 +421,7 @@ Partial Public Class zDelFatturaR
             If UBound(Split(RIGHEFATTURATE, ",")) = 1 Then
                 If St2.LastIndexOf(",") = St2.Length - 2 Then
                     X = 10
-                    Y = "0"
+                    If CStr(RIGHEFATTURATE).LastIndexOf(",") = CStr(RIGHEFATTURATE).Length - 2 Then Y = "0" Else Y = ""
                 ElseIf St2.LastIndexOf(",") = St2.Length - 1 Then
                     X = 20
                     Y = "00"
@@ -441,7 +441,7 @@ Partial Public Class zDelFatturaR
             If UBound(Split(Netto, ",")) = 1 Then
                 If Fnetto.LastIndexOf(",") = Fnetto.Length - 2 Then
                     X = 10
-                    Y = "0"
+                    If CStr(Netto).LastIndexOf(",") = CStr(Netto).Length - 2 Then Y = "0" Else Y = ""
                 ElseIf Fnetto.LastIndexOf(",") = Fnetto.Length - 1 Then
                     X = 20
                     Y = "00"
@@ -461,13 +461,13 @@ Partial Public Class zDelFatturaR
             ' + 10 + 0 + 5 = 265.
             Totfatt = (Netto - RIGHEFATTURATE) + (TextBox15.Text * 1) + (TextBox16.Text * 1) + (TextBox17.Text * 1)
 
-            FTotfatt = Totfatt.ToString.Substring(0, FTotfatt.ToString.IndexOf(",") + 2)
+            FTotfatt = Totfatt.ToString.Substring(0, Totfatt.ToString.IndexOf(",") + 2)
             If UBound(Split(Totfatt, ",")) = 1 Then
 
                 If FTotfatt.LastIndexOf(",") = FTotfatt.Length - 2 Then
 
                     X = 10
-                    Y = "0"
+                    If CStr(Totfatt).LastIndexOf(",") = CStr(Totfatt).Length - 2 Then Y = "0" Else Y = ""
                 ElseIf FTotfatt.LastIndexOf(",") = FTotfatt.Length - 1 Then
                     X = 20
                     Y = "00"
@@ -492,7 +492,7 @@ Partial Public Class zDelFatturaR
             If UBound(Split(TotaleIva, ",")) = 1 Then
                 If Ftotiva.LastIndexOf(",") = Ftotiva.Length - 2 Then
                     X = 10
-                    Y = "0"
+                    If CStr(TotaleIva).LastIndexOf(",") = CStr(TotaleIva).Length - 2 Then Y = "0" Else Y = ""
                 ElseIf Ftotiva.LastIndexOf(",") = Ftotiva.Length - 1 Then
                     X = 20
                     Y = "00"
@@ -594,10 +594,17 @@ Partial Public Class zDelFatturaR
         End If
 
 
-        ' This is reached only when the page was drawn without error. After a jump to L0 the
-        ' close is skipped.
-        If objConnection.State = ConnectionState.Open Then objConnection.Close()
 L0:
+        ' Both paths close the readers and the connection and free the fonts of the page.
+        If Not RS1 Is Nothing AndAlso Not RS1.IsClosed Then RS1.Close()
+        If Not RS2 Is Nothing AndAlso Not RS2.IsClosed Then RS2.Close()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
+        NF.Dispose()
+        NT.Dispose()
+        NS.Dispose()
+        NR.Dispose()
+        NTit.Dispose()
+        NIva.Dispose()
         ' A normal run also reaches L0. Err.Number is then 0, and nothing is shown or logged.
         If Err.Number <> 0 Then
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
