@@ -194,6 +194,9 @@ Partial Public Class zDelFatturaR
 ' Success also falls through to this label, so Err.Number tells the two paths apart.
 ErrorHandler:
         If Err.Number <> 0 Then
+            If Not readerID Is Nothing AndAlso Not readerID.IsClosed Then readerID.Close()
+            If Not readerDIL Is Nothing AndAlso Not readerDIL.IsClosed Then readerDIL.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
 
 
