@@ -38,7 +38,7 @@ Partial Public Class zDelFatturaR
     Dim RigheAssegnatePerPagina As Integer
 
     Private Sub riempidaticlienti()
-        ' Any failure jumps to Errore, which skips the Close below and shows and logs the error.
+        ' Any failure jumps to Errore, which closes the connection and shows and logs the error.
         On Error GoTo Errore
         If objConnectionbis.State = ConnectionState.Closed Then
             objConnectionbis.Open()
@@ -122,6 +122,7 @@ Partial Public Class zDelFatturaR
 ' A successful run also reaches this label, and then Err.Number is 0.
 Errore:
         If Err.Number Then
+            If objConnectionbis.State = ConnectionState.Open Then objConnectionbis.Close()
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim strPath As String = Application.StartupPath & "\Error.log"
             System.IO.File.AppendAllText(strPath, Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
