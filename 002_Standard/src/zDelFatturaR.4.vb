@@ -103,6 +103,8 @@ Partial Public Class zDelFatturaR
 ErrorHandler:
         ' Error-handling routine.
         If Err.Number <> 0 Then
+            If Not objDataReader Is Nothing AndAlso Not objDataReader.IsClosed Then objDataReader.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " + Me.Name.ToString() + vbCrLf + "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim PathFile As String
             PathFile = Application.StartupPath + "\Error.log"
@@ -172,6 +174,8 @@ ErrorHandler:
 ErrorHandler:
         ' Error-handling routine.
         If Err.Number <> 0 Then
+            If Not objDataReader Is Nothing AndAlso Not objDataReader.IsClosed Then objDataReader.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " + Me.Name.ToString() + vbCrLf + "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim PathFile As String
             PathFile = Application.StartupPath + "\Error.log"
@@ -297,8 +301,7 @@ ErrorHandler:
     Private Sub ComboBox2_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox2.SelectedIndexChanged
         On Error Resume Next
         Dim Netto As Double = TextBox14.Text
-        ' Here the discount is compared with the unit price alone, not multiplied by the quantity.
-        Dim Percentuale As Double = TextBox12.Text
+        Dim Percentuale As Double = TextBox12.Text * 1 * TextBox10.Text
         If (TextBox10.Text <> "") And (TextBox11.Text <> "") And (TextBox12.Text <> "") And (TextBox14.Text <> "") And (ComboBox2.Text <> "") And (ComboBox3.Text <> "") And (Netto <= Percentuale) Then
             Button5.Enabled = True
         Else
@@ -309,7 +312,7 @@ ErrorHandler:
     Private Sub ComboBox3_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox3.SelectedIndexChanged
         On Error Resume Next
         Dim Netto As Double = TextBox14.Text
-        Dim Percentuale As Double = TextBox12.Text
+        Dim Percentuale As Double = TextBox12.Text * 1 * TextBox10.Text
         If (TextBox10.Text <> "") And (TextBox11.Text <> "") And (TextBox12.Text <> "") And (TextBox14.Text <> "") And (ComboBox2.Text <> "") And (ComboBox3.Text <> "") And (Netto <= Percentuale) Then
             Button5.Enabled = True
         Else
