@@ -17,8 +17,8 @@ Partial Public Class zDelFatturaR
             If MsgBox("Eliminare la riga selezionata? " & vbCrLf & "Descrizione: " & DataGridView1.CurrentRow.Cells.Item(2).Value, vbYesNo) = vbYes Then
                 Dim riga As Integer = 0
                 Dim perce As Integer
-                Dim cella As String = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value.ToString
-                ' Cell 5 holds the rate text and picks the DataGridView2 row: Esente goes to 0, 4
+                Dim cella As String = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(6).Value.ToString
+                ' Cell 6 holds the rate text and picks the DataGridView2 row: Esente goes to 0, 4
                 ' to 1, 10 to 2 and 20 to 3. Any other text leaves riga at 0, so those amounts
                 ' come off the Esente row.
                 If cella = "Esente" Then riga = 0 : perce = 0
@@ -26,15 +26,15 @@ Partial Public Class zDelFatturaR
                 If cella = "10" Then riga = 2 : perce = 10
                 If cella = "20" Then riga = 3 : perce = 20
                 ' The amounts are subtracted before RemoveAt because they are read from the
-                ' current row. Cell 4 comes off column 0 of the matching rate row. Cell 6 comes
-                ' off column 2 and the first total in DataGridView3, and cell 7 comes off column 3
-                ' and the second total. For example, a rate 20 line with cell 6 = 100 lowers row 3
+                ' current row. Cell 5 comes off column 0 of the matching rate row. Cell 7 comes
+                ' off column 2 and the first total in DataGridView3, and cell 8 comes off column 3
+                ' and the second total. For example, a rate 20 line with cell 7 = 100 lowers row 3
                 ' column 2 and the first total by 100 each.
-                DataGridView2.Rows(riga).Cells(0).Value -= DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(4).Value
-                DataGridView2.Rows(riga).Cells(2).Value -= DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(6).Value
-                DataGridView2.Rows(riga).Cells(3).Value -= DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value
-                DataGridView3.Rows(0).Cells(0).Value -= DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(6).Value
-                DataGridView3.Rows(0).Cells(1).Value -= DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value
+                DataGridView2.Rows(riga).Cells(0).Value -= DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value
+                DataGridView2.Rows(riga).Cells(2).Value -= DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value
+                DataGridView2.Rows(riga).Cells(3).Value -= DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(8).Value
+                DataGridView3.Rows(0).Cells(0).Value -= DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value
+                DataGridView3.Rows(0).Cells(1).Value -= DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(8).Value
                 DataGridView1.Rows.RemoveAt(DataGridView1.CurrentRow.Index)
                 ' Once the last line is gone, all four rate rows and both totals are set to "0,00"
                 ' text instead of relying on the subtractions to reach zero, and deletion is
@@ -177,6 +177,8 @@ Err_Comando:
         Exit Sub
 Err_Comando:
         If Err.Number <> 0 Then
+            If Not RS Is Nothing AndAlso Not RS.IsClosed Then RS.Close()
+            If objConnection.State = Data.ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbNewLine & _
             "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim path As String = Application.StartupPath & "\Error.log"
@@ -294,19 +296,19 @@ Err_Comando:
         If Not IsNumeric(e.KeyChar) And Not Asc(e.KeyChar) = 8 And Not Asc(e.KeyChar) = 44 Then e.Handled = True
     End Sub
     Private Sub TextBox15_MouseClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBox15.MouseClick
-        If TextBox12.Text = "0,00" Then TextBox12.Text = ""
+        If TextBox15.Text = "0,00" Then TextBox15.Text = ""
     End Sub
     Private Sub TextBox16_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox16.KeyPress
         If Not IsNumeric(e.KeyChar) And Not Asc(e.KeyChar) = 8 And Not Asc(e.KeyChar) = 44 Then e.Handled = True
     End Sub
     Private Sub TextBox16_MouseClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBox16.MouseClick
-        If TextBox12.Text = "0,00" Then TextBox12.Text = ""
+        If TextBox16.Text = "0,00" Then TextBox16.Text = ""
     End Sub
     Private Sub TextBox17_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox17.KeyPress
         If Not IsNumeric(e.KeyChar) And Not Asc(e.KeyChar) = 8 And Not Asc(e.KeyChar) = 44 Then e.Handled = True
     End Sub
     Private Sub TextBox17_MouseClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBox17.MouseClick
-        If TextBox12.Text = "0,00" Then TextBox12.Text = ""
+        If TextBox17.Text = "0,00" Then TextBox17.Text = ""
     End Sub
     Private Sub ComboBox1_KeyPress1(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles ComboBox1.KeyPress
         ' Same as ComboBox4: the year can only be picked from the list.
