@@ -160,8 +160,8 @@ Partial Public Class zDelFatturaR
                 Dato = Datareader.Item(0).ToString
                 ComboBox6.Items.Add(Dato)
             Next
-            Datareader.Close()
         End If
+        Datareader.Close()
 
         ' Every filler closes the shared connection when done, so the next one opens it again.
         If objConnection.State = ConnectionState.Open Then
@@ -231,8 +231,10 @@ Partial Public Class zDelFatturaR
 
         Exit Sub
 ' Errors are shown to the user and appended to Error.log in the program folder. Execution jumps
-' here past the close above, so the connection is not closed on this path.
+' here past the close above, so the reader and the connection are closed here.
 errore:
+        If Datareader IsNot Nothing AndAlso Not Datareader.IsClosed Then Datareader.Close()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
         If Err.Number <> 0 Then
             MsgBox("Unexpected error" & Str(Err.Number) & _
                     " in Form " & Me.Name.ToString & vbNewLine & "Contattare il Fornitore del Software per segnalare l'errore.")
