@@ -372,6 +372,53 @@ Public Class Fatture
         Next
     End Sub
 
+    ' Cancella Fattura Ricevuta, its ANTEPRIMA printed: a row of 1 x 12,34 at 22 % prints its taxable, its VAT
+    ' (2,71) and the totals with two decimals, in the plain layout and, with the Plus module bought, in the one
+    ' that wraps a 71-character description over three lines of 35, down to its last character.
+    <Test>
+    Public Sub DelFatturaRStampaImportiConDueDecimali()
+        StampaFatturaRicevuta(False)
+    End Sub
+
+    <Test>
+    Public Sub zDelFatturaRStampaImportiConDueDecimali()
+        StampaFatturaRicevuta(True)
+    End Sub
+
+    Private Sub StampaFatturaRicevuta(ByVal remoto As Boolean)
+        Const descrizione As String = "Lenti progressive in policarbonato con trattamento per la luce blu e UV"
+        Dim testi As New List(Of String)
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Try
+            Dim fattura As String = UnaFatturaRicevuta.Replace("(1,'Lenti','pz',5,40,0.22,0,'',40)", "(1,'" & descrizione & "','pz',1,12.34,0.22,0,'',12.34)")
+            Dim form As Form = ApriLavoro(principale, remoto, messaggi, DatiSocietari & DueFornitori & Tabelle & fattura, "ToolStripMenuItem14", "DelFatturaR")
+            For Each plus As String In {"NO", "SI"}
+                If plus = "SI" Then
+                    form.Close()
+                    Casella(principale, "TextBox7").Text = plus
+                    Premi(principale, "ToolStripMenuItem14")
+                    form = Modulo(If(remoto, "z", "") & "DelFatturaR")
+                    Attendi(Function() form.Visible)
+                End If
+                ScegliDocumento(form)
+                Dim pdf As String() = StampaPdf(Sub() Clic(form, "Button7")) ' ANTEPRIMA, then its Stampa
+                Assert.GreaterOrEqual(pdf.Length, 1, "PDF " & plus)
+                testi.Add(TestoPdf(pdf(0)))
+            Next
+            Assert.AreEqual(0, messaggi.Count, String.Join(" / ", messaggi))
+        Finally
+            Esci(principale)
+        End Try
+        NessunErrore()
+        For Each testo As String In testi
+            StringAssert.DoesNotMatch(",\d{3}", testo)
+            StringAssert.IsMatch("(?<![\d,])12,34(?!\d)", testo)
+            StringAssert.IsMatch("(?<![\d,])2,71(?!\d)", testo)
+        Next
+        StringAssert.Contains(descrizione.Replace(" ", ""), Text.RegularExpressions.Regex.Replace(testi(1), "\s", ""))
+    End Sub
+
     ' Lista Fatture Ricevute: the list shows received invoice 1 of March 2025 with its supplier, a click on it
     ' shows the invoice, and its preview is printed.
     <Test>
