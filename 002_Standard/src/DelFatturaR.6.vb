@@ -69,6 +69,7 @@ Partial Public Class DelFatturaR
         End If
         GoTo FINE
 Err:
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
         MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbNewLine & "Contattare il Fornitore del Software per segnalare l'errore.")
         Dim pathfile As String
         pathfile = Application.StartupPath & "\Error.log"
@@ -253,6 +254,7 @@ FINE:
         End If
         GoTo FINE
 ERR:
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
         MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbNewLine & "Contattare il Fornitore del Software per segnalare l'errore.")
         Dim pathfile As String
         pathfile = Application.StartupPath & "\Error.log"
@@ -373,9 +375,8 @@ FINE:
             var = (dbreader2(4) * dbreader2(5)) - dbreader2(7) + ((dbreader2(4) * dbreader2(5) - dbreader2(7)) * dbreader2(6))
 
 
-            ' Int truncates, so any discount from 0 up to but not including 1 takes the
-            ' no-discount branch below.
-            If Int(DataGridView1.Rows(i).Cells(7).Value) <> 0 Then
+            ' Only a line with no discount takes the no-discount branch below.
+            If CDbl(DataGridView1.Rows(i).Cells(7).Value) <> 0 Then
                 var = var2
                 var3 = DataGridView1.Rows(i).Cells(7).Value
                 f = DataGridView1.Rows(i).Cells(1).Value
@@ -446,6 +447,7 @@ FINE:
         End If
         GoTo FINE
 ERR:
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
 
         MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbNewLine & "Contattare il Fornitore del Software per segnalare l'errore.")
         Dim pathfile As String
