@@ -76,6 +76,7 @@ Partial Public Class zDelFatturaR
         End If
 ERR1:
         If Err.Number <> 0 Then
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             'Registro le info in un file di log
             Dim sFileName As String = Application.StartupPath & "\Error.log"
@@ -286,6 +287,7 @@ ERR1:
         End If
 ERR1:
         If Err.Number <> 0 Then
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             'Registro le info in un file di log
             Dim sFileName As String = Application.StartupPath & "\Error.log"
@@ -363,8 +365,8 @@ ERR1:
             End If
             DataGridView1.Rows(i).Cells(7).Value = objReader4(7)
             totaleriga = (objReader4(4) * objReader4(5) - objReader4(7)) + ((objReader4(4) * objReader4(5) - objReader4(7)) * objReader4(6))
-            ' Int truncates, so an amount between 0 and 1, such as 0.50, takes the Else branch.
-            If Int(DataGridView1.Rows(i).Cells(7).Value) <> 0 Then
+            ' Only a line with no discount takes the Else branch.
+            If CDbl(DataGridView1.Rows(i).Cells(7).Value) <> 0 Then
                 'Ricavo il prezzo unitario scontato senza iva
                 Dim prezzo_staccato As Double = prezzo
                 Dim Imposta As Double = DataGridView1.Rows(i).Cells(7).Value
@@ -422,12 +424,13 @@ ERR1:
         Next
         objReader4.Close()
 
-        ' Reached only when no error occurred. The error path skips this Close.
+        ' Reached only when no error occurred. The error path closes the connection below.
         If objConnection.State = ConnectionState.Open Then
             objConnection.Close()
         End If
 ERR1:
         If Err.Number <> 0 Then
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             'Registro le info in un file di log
             Dim sFileName As String = Application.StartupPath & "\Error.log"
