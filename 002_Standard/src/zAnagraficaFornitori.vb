@@ -50,8 +50,8 @@ Public Class zAnagraficaFornitori
         DataGridView1.Rows.Clear()
     End Sub
     Private Sub riempilista()
-        ' On any error, execution jumps straight to Errore and skips the remaining steps,
-        ' including closing the connection.
+        ' On any error, execution jumps straight to Errore and skips the remaining steps; the
+        ' connection is closed there.
         On Error GoTo Errore:
         If objConnection.State = ConnectionState.Closed Then objConnection.Open()
 
@@ -150,6 +150,7 @@ Errore:
         ' This label is also reached when the method ends normally. Err.Number is 0 then, so
         ' nothing is shown or logged.
         If Err.Number Then
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & _
                 Str(Err.Number) & " in Form " & _
                 Me.Name.ToString + vbCrLf & _
@@ -288,7 +289,7 @@ Errore:
     End Sub
 
     Private Sub DataGridView1_CellDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView1.CellDoubleClick
-        If DataGridView1.CurrentRow.Index <> DataGridView1.RowCount Then
+        If DataGridView1.CurrentRow IsNot Nothing AndAlso DataGridView1.CurrentRow.Index <> DataGridView1.RowCount Then
             zModFornitore.MdiParent = Principale
             zModFornitore.Show()
         End If
