@@ -251,6 +251,9 @@ Chiudi:
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbNewLine & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim filelog As String = Application.StartupPath & "\Error.log"
             System.IO.File.AppendAllText(filelog, Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Now.Hour & ":" & Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbNewLine)
+            If objConnection.State = ConnectionState.Open Then
+                objConnection.Close()
+            End If
         End If
     End Sub
     Public Function controllaseEAN(ByVal textboxbb As String) 'per controllare l'ean
@@ -261,8 +264,9 @@ Chiudi:
         If textboxbb.Length = 13 Then 'se ha 13 cifre
             Dim indice As Integer
             For indice = 1 To 13
-                ' Every character must be a digit; a letter or space makes this conversion throw.
+                ' Every character must be a digit; a letter or space makes the code invalid.
                 ' Index 0 of ean is never used, so ean(1) is the first digit.
+                If textboxbb.Chars(indice - 1) < "0"c Or textboxbb.Chars(indice - 1) > "9"c Then Return 0
                 ean(indice) = Int(CStr(textboxbb.Chars(indice - 1)))
             Next
 
@@ -306,6 +310,7 @@ Chiudi:
         If textboxAA.Length = 12 Then 'se ha 12 cifre
             Dim indice As Integer
             For indice = 1 To 12
+                If textboxAA.Chars(indice - 1) < "0"c Or textboxAA.Chars(indice - 1) > "9"c Then Return 0
                 upc(indice) = Int(CStr(textboxAA.Chars(indice - 1)))
             Next
 
