@@ -66,6 +66,7 @@ Partial Public Class zDisattivaUtente
 ' A successful run also reaches this label, so Err.Number is nonzero only after a real error.
 EventErr:
         If Err.Number <> 0 Then
+            If objConnection.State = 1 Then objConnection.Close()
             MsgBox("Unexpected error" + Err.Number.ToString + " in Form " + Me.Name.ToString + vbCrLf + _
            "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim PathErrore As String = Application.StartupPath + "\Error.log"
@@ -111,6 +112,7 @@ EventErr:
         riempilista()
 EventErr:
         If Err.Number <> 0 Then
+            If objConnection.State = 1 Then objConnection.Close()
             MsgBox("Unexpected error" + Err.Number.ToString + " in Form " + Me.Name.ToString + vbCrLf + _
            "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim PathErrore As String = Application.StartupPath + "\Error.log"
