@@ -110,6 +110,7 @@ Public Class zDisattivaUtente
 errore:
 
         If Err.Number <> 0 Then
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             strappo(0) = "Unexpected error"
             strappo(1) = Err.Number.ToString
             strappo(2) = " in Form "
@@ -200,6 +201,7 @@ errore:
 
 errore:
         If Err.Number <> 0 Then
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             strappo(0) = "Unexpected error"
             strappo(1) = Err.Number.ToString
             strappo(2) = " in Form "
