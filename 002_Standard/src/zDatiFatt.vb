@@ -84,10 +84,14 @@ Public Class zDatiFatt
 
         ' The logo is shown and LOGO is set only if the stored file still exists. Otherwise LOGO
         ' keeps its current value, which is Nothing on first load.
-        If reader(10) <> "" Then
+        If reader(10).ToString <> "" Then
             If System.IO.File.Exists(reader(10)) Then
-                ' Image.FromFile keeps the file locked while the image is displayed.
-                PictureBox1.Image = Image.FromFile(reader(10))
+                ' Image.FromFile keeps the file locked until the image is disposed, so a copy is
+                ' shown and the loaded image is disposed at once.
+                If PictureBox1.Image IsNot Nothing Then PictureBox1.Image.Dispose()
+                Dim imgFile As Image = Image.FromFile(reader(10))
+                PictureBox1.Image = New Bitmap(imgFile)
+                imgFile.Dispose()
                 LOGO = reader(10)
             End If
         End If
@@ -97,6 +101,9 @@ Public Class zDatiFatt
         End If
         GoTo Fineokgo
 Erroraccio:
+        If objConnection.State = ConnectionState.Open Then
+            objConnection.Close()
+        End If
         MsgBox("Unexpected error" + Str(Err.Number) + " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
         ' The error is appended to Error.log in the program folder. The file is created if it does
         ' not exist.
