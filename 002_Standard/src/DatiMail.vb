@@ -11,7 +11,11 @@ Public Class DatiMail
     Dim objConnection As New System.Data.OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;" & "Data Source=" & Principale.TextBox5.Text & ";Persist Security Info=False")
 
     Private Sub DatiMail_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        riempi()
+        Try
+            riempi()
+        Catch ex As OleDbException
+            MsgBox(ex.Message)
+        End Try
     End Sub
 
     Private Sub Button2_Click(sender As System.Object, e As System.EventArgs) Handles Button2.Click
@@ -28,6 +32,7 @@ Public Class DatiMail
         If objConnection.State = ConnectionState.Closed Then
             objConnection.Open()
         End If
+        Try
         strSQL = "SELECT count(*) FROM DatiMail"
         Dim objCommand1 As OleDbCommand = New OleDbCommand(strSQL, objConnection)
         Dim objDataReader1 As OleDbDataReader = objCommand1.ExecuteReader()
@@ -68,9 +73,11 @@ Public Class DatiMail
         End If
 
 
+        Finally
         If objConnection.State = ConnectionState.Open Then
             objConnection.Close()
         End If
+        End Try
     End Sub
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
@@ -99,6 +106,7 @@ Public Class DatiMail
         If objConnection.State = ConnectionState.Closed Then
             objConnection.Open()
         End If
+        Try
 
         strSQL = "SELECT count(*) FROM SMTP"
         objCommand = New OleDbCommand(strSQL, objConnection)
@@ -172,9 +180,11 @@ Public Class DatiMail
         objCommand1.Parameters.AddWithValue("@Utente", temp_utente)
         Dim objDataAdapter As OleDbDataAdapter
         objDataAdapter = objCommand1.ExecuteScalar
+        Finally
         If objConnection.State = ConnectionState.Open Then
             objConnection.Close()
         End If
+        End Try
 
         MsgBox("I dati E-Mail sono stati salvati.", MsgBoxStyle.OkOnly, Nothing)
         ' The other mail forms are refreshed after the data is saved and the message is confirmed.
