@@ -13,8 +13,8 @@ Public Class zDelMagazzino
     ''' </summary>
     Dim MAGAZZINO(50000) As Integer
     ''' <summary>
-    ''' Set to 1 by controllamagazzino when stock remains, 0 otherwise. Button1_Click reads it right
-    ''' after the check.
+    ''' Set to 1 by controllamagazzino when stock remains or the check fails, 0 otherwise.
+    ''' Button1_Click reads it right after the check.
     ''' </summary>
     Dim VUOTO As Integer = 0
 
@@ -81,12 +81,15 @@ Public Class zDelMagazzino
         End If
 
 ' Normal completion also falls through to this label. Err.Number = 0 then means no error. On an
-' error the connection is left as it was; each method opens it only when it is Closed.
+' error the connection is closed here.
 gestioneerrore:
         If Err.Number = 0 Then
             'Err.Number = 0, non si è verificato nessun errore lascia che il programma continui regolarmente
             Exit Sub
         Else
+            If objConnection.State = ConnectionState.Open Then
+                objConnection.Close()
+            End If
             ' Se si è verificato un errore mostra il messaggio e scrive nel file Error.log poi esce
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & Chr(13) & Chr(10) & "Contattare il Fornitore del Software per segnalare l'errore.")
 
@@ -339,7 +342,7 @@ gestioneerrore:
             myDR5.Close()
         End If
 
-        sql = "SELECT count(*) FROM Movimenti WHERE Tipologia='SPOSTAMENTO' and Magazzino1=" & MAGAZZINO(ComboBox1.SelectedIndex) & " and Magazzino2<>" & MAGAZZINO(ComboBox1.SelectedIndex)
+        sql = "SELECT count(*) FROM Movimenti WHERE Tipologia='SPOSTAMENTO' and Magazzino1<>Magazzino2 and (Magazzino1=" & MAGAZZINO(ComboBox1.SelectedIndex) & " or Magazzino2=" & MAGAZZINO(ComboBox1.SelectedIndex) & ")"
 
         Dim myCommand00 As New MySqlCommand(sql, objConnection)
         Dim myDR44 As MySqlDataReader
@@ -350,7 +353,7 @@ gestioneerrore:
         myDR44.Close()
         myint3 = 0
         If miint > 0 Then
-            sql = "SELECT sum(Quantita) FROM Movimenti WHERE Tipologia='SPOSTAMENTO' and Magazzino1=" & MAGAZZINO(ComboBox1.SelectedIndex) & " and Magazzino2<>" & MAGAZZINO(ComboBox1.SelectedIndex)
+            sql = "SELECT sum(IF(Magazzino1=" & MAGAZZINO(ComboBox1.SelectedIndex) & ", Quantita, -Quantita)) FROM Movimenti WHERE Tipologia='SPOSTAMENTO' and Magazzino1<>Magazzino2 and (Magazzino1=" & MAGAZZINO(ComboBox1.SelectedIndex) & " or Magazzino2=" & MAGAZZINO(ComboBox1.SelectedIndex) & ")"
 
             Dim myCommand22 As New MySqlCommand(sql, objConnection)
             Dim myDR55 As MySqlDataReader
@@ -361,9 +364,9 @@ gestioneerrore:
         End If
 
         ' Remaining stock is loads (CARICO into Magazzino2), minus unloads (SCARICO from
-        ' Magazzino2), minus transfers out (SPOSTAMENTO from Magazzino1 to a different
-        ' Magazzino2). For example, 100 loaded, 30 unloaded and 50 moved out gives 100 > 80, so
-        ' the delete is refused.
+        ' Magazzino2), minus net transfers out (SPOSTAMENTO from Magazzino1 to a different
+        ' Magazzino2, less those from another warehouse into it). For example, 100 loaded, 30
+        ' unloaded and 50 moved out gives 100 > 80, so the delete is refused.
         If myint1 > myint2 + myint3 Then
             MsgBox("Impossibile eliminare il magazzino" & Chr(13) & "E' necessario svuotare il magazzino prima di poterlo eliminare", MsgBoxStyle.Exclamation)
             VUOTO = 1
@@ -380,6 +383,10 @@ gestioneerrore:
             'Err.Number = 0, non si è verificato nessun errore lascia che il programma continui regolarmente
             Exit Sub
         Else
+            VUOTO = 1
+            If objConnection.State = ConnectionState.Open Then
+                objConnection.Close()
+            End If
             ' Se si è verificato un errore mostra il messaggio e scrive nel file Error.log poi esce
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & Chr(13) & Chr(10) & "Contattare il Fornitore del Software per segnalare l'errore.")
 
