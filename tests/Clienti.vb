@@ -222,6 +222,44 @@ Public Class Clienti
         Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
     End Sub
 
+    ' The right lens's details: a barcode typed with a slip (a letter among the digits) is no code,
+    ' and the far row of the visit imported gives the addition, near sphere less far sphere.
+    <Test>
+    Public Sub DettagliLenteDXImportaLaPrescrizioneLontanoConLAddizione()
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Accedi(messaggi)
+        Try
+            Archivio(False, "INSERT INTO Anagrafica (RagioneSociale,Cognome,Nome,DataNascita,DomCitta,Tel2) VALUES ('','Rossi','Maria','1970-05-01 00:00:00','Firenze','055123')")
+            Dim scheda As Form = ApriScheda(principale, False)
+            Premi(scheda, "Button11")
+            Dim visita As DataGridView = Casella(scheda, "DataGridView1")
+            For Each riga As Integer In {0, 2}
+                visita.Item(0, riga).Value = If(riga = 0, "-1,25", "+1,00")
+                visita.Item(1, riga).Value = "-0,50"
+                visita.Item(2, riga).Value = "90"
+            Next
+            Premi(scheda, "Button3")
+            Premi(scheda, "Button12")
+            Scrivi(scheda, "TextBox11", "Ottica Sole", "TextBox12", "Classic", "TextBox13", "M12")
+            Premi(scheda, "Button13")
+            Premi(scheda, "Button15")
+            Scrivi(scheda, "TextBox21", "Progressiva")
+            Premi(scheda, "Button17")
+            Premi(scheda, "Button8")
+            Dim lente As Form = Modulo("DettagliLenteDX")
+            Scrivi(lente, "TextBox88", "80012345678A")
+            CType(Casella(lente, "ComboBox1"), ComboBox).SelectedItem = "Lontano"
+            Premi(lente, "Button1")
+            Premi(lente, "Button2")
+            lente.Close()
+            scheda.Close()
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual("-1,25|-0,50|90|+2,25", Archivio(False, "SELECT Sfero,Cyl,Asse,Addd FROM DettaglioLenteDX WHERE Lente=(SELECT ID FROM LentiOcchialiDX)"))
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+    End Sub
+
     <Test>
     Public Sub SchedaClienteAddLenteSXEliminazioniEFattura()
         SchedaModifiche(False)
