@@ -452,6 +452,34 @@ Public Class Magazzino
         Assert.AreEqual("Centrale", LeggiSu(remota, "SELECT Nome FROM Magazzino"))
     End Sub
 
+    ' A warehouse whose goods came only by a transfer from another one still holds them: refused.
+    <Test>
+    Public Sub CancellaMagazzinoRifiutaQuelloRiempitoDaUnoSpostamento()
+        CancellaMagazzinoSpostato(False)
+    End Sub
+
+    <Test>
+    Public Sub CancellaMagazzinoRifiutaQuelloRiempitoDaUnoSpostamentoSuMySql()
+        CancellaMagazzinoSpostato(True)
+    End Sub
+
+    Private Shared Sub CancellaMagazzinoSpostato(ByVal remota As Boolean)
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = AccediSu(messaggi, remota)
+        Try
+            EseguiSu(remota, DueMerci & ";" & Spostamenti)
+            Premi(principale, "ToolStripMenuItem39")
+            Dim elimina As Form = Modulo(If(remota, "zDelMagazzino", "DelMagazzino"))
+            Dim magazzini As ComboBox = Casella(elimina, "ComboBox1")
+            magazzini.SelectedIndex = magazzini.Items.IndexOf("Vetrina")
+            CType(Casella(elimina, "Button1"), Button).PerformClick()
+            Assert.AreEqual({"Impossibile eliminare il magazzino" & vbCr & "E' necessario svuotare il magazzino prima di poterlo eliminare"}, messaggi.ToArray())
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual("Centrale" & vbLf & "Vetrina", LeggiSu(remota, "SELECT Nome FROM Magazzino ORDER BY ID"))
+    End Sub
+
     ' Merce&Magazzini > Magazzino > Inventario: the stock of Centrale after two pieces moved out and
     ' one unloaded, listed, then written to an Excel sheet beside the program (the question to open
     ' it answered No). The module check refuses the item on a fresh install, as for the goods load;
