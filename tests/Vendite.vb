@@ -366,6 +366,37 @@ Public Class Vendite
         Next
     End Sub
 
+    ' Opzioni > Dati Societari on a row of the older layout (city and province together in Citta, no
+    ' Comune) written without a logo: the data shown as city, province and REA, and saved back as
+    ' they were.
+    <Test>
+    Public Sub DatiFattRiapreESalvaLaRigaVecchiaSenzaLogo()
+        DatiSocietariVecchi(False)
+    End Sub
+
+    <Test>
+    Public Sub zDatiFattRiapreESalvaLaRigaVecchiaSenzaLogo()
+        DatiSocietariVecchi(True)
+    End Sub
+
+    Private Sub DatiSocietariVecchi(ByVal remoto As Boolean)
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Try
+            If remoto Then PassaAMySql(principale) : messaggi.Clear()
+            Scrivi(remoto, "INSERT INTO DatiFatture (ID,Nome,Via,N,CAP,Citta,Stato,Piva,CF,Reg,REANumero) VALUES (0,'Ottica Prova','Via Dante','3','43100','Parma (PR)','Italia','01234567890','01234567890','','12345')")
+            Premi(principale, "ToolStripMenuItem27")
+            Dim form As Form = Modulo(If(remoto, "zDatiFatt", "DatiFatt"))
+            Attendi(Function() form.Visible)
+            Clic(form, "Button1") ' SALVA
+            Assert.AreEqual({"Dati salvati."}, messaggi.ToArray())
+        Finally
+            Esci(principale)
+        End Try
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+        Assert.AreEqual(If(remoto, "Parma (PR)|12345", "Parma (PR)|PR|Parma|PR|12345"), Leggi(remoto, If(remoto, "SELECT Citta,REANumero FROM DatiFatture", "SELECT Citta,Provincia,Comune,REAUfficio,REANumero FROM DatiFatture")))
+    End Sub
+
     ' Opzioni > Opzioni di Stampa: the PDF printer chosen in the print dialog is kept by the program,
     ' and the cash book's print goes to it.
     <Test>
