@@ -83,6 +83,34 @@ Public Class Fornitori
         Assert.IsFalse(IO.File.Exists(IO.Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
     End Sub
 
+    ' A new supplier's tax code worked out by Calcola CF (CaclocaCodFisc) from surname, name, date,
+    ' municipality and sex, and handed back to the supplier's form when the calculator closes.
+    <Test>
+    Public Sub InsFornitoreCalcolaIlCodiceFiscale()
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Try
+            Premi(principale, "AnagraficaFornitoriToolStripMenuItem")
+            Premi(Modulo("AnagraficaFornitori"), "Button1")
+            Dim scheda As Form = Modulo("InsFornitore")
+            Premi(scheda, "Button2")
+            Dim calcolo As Form = Modulo("CaclocaCodFisc")
+            Scrivi(calcolo, "txtCognome", "Rossi", "txtNome", "Mario")
+            For Each scelta As String() In {New String() {"ComboBox1", "01"}, New String() {"ComboBox2", "05"}, New String() {"ComboBox3", "70"}, New String() {"ComboBox4", "ROMA"}}
+                CType(Casella(calcolo, scelta(0)), ComboBox).SelectedItem = scelta(1)
+            Next
+            CType(Casella(calcolo, "opzM"), RadioButton).Checked = True
+            Premi(calcolo, "cmdCalcolaCF")
+            Assert.AreEqual("RSSMRA70E01H501A", Casella(calcolo, "txtCF").Text)
+            calcolo.Close()
+            Assert.AreEqual("RSSMRA70E01H501A", Casella(scheda, "TextBox4").Text)
+            Assert.IsEmpty(messaggi)
+        Finally
+            Esci(principale)
+        End Try
+        Assert.IsFalse(IO.File.Exists(IO.Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+    End Sub
+
     ' Anagrafiche > Anagrafica Dipendenti: a new employee (InsDipendente), listed, modified
     ' (ModDipendente), its card (SchedaDipendente) saved, then deleted.
     <Test>
