@@ -247,6 +247,7 @@ errore:
         Dim objWriter As New System.IO.StreamWriter(Application.StartupPath & "\Error.log", True)
         objWriter.WriteLine(System.DateTime.Now.Day.ToString & "/" & System.DateTime.Now.Month.ToString & "/" & System.DateTime.Now.Year.ToString & " Ora:" & System.DateTime.Now.Hour & ":" & System.DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description)
         objWriter.Close()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
 fine:
 
     End Sub
@@ -258,6 +259,7 @@ fine:
         Dim int_arr(13) As Integer
         If textboxbb.Length = 13 Then
             For i = 1 To 13
+                If textboxbb.Chars(i - 1) < "0"c Or textboxbb.Chars(i - 1) > "9"c Then Return 0
                 int_arr(i) = Int(textboxbb.Chars(i - 1).ToString)
             Next i
             Dim parispedix As Integer
@@ -295,6 +297,7 @@ fine:
         Dim int_arr(12) As Integer
         If textboxAA.Length = 12 Then
             For i = 1 To 12
+                If textboxAA.Chars(i - 1) < "0"c Or textboxAA.Chars(i - 1) > "9"c Then Return 0
                 int_arr(i) = Int(textboxAA.Chars(i - 1).ToString)
             Next i
             Dim parispedix As Integer
