@@ -91,12 +91,12 @@ Public Class Listini
                         SQLb &= "Tel2,Fax1,Fax2,Cell1,Cell2,"
                         SQLb &= "Nota1,Nota2,Nota3,Nota4,Data,"
                         SQLb &= "ResProvincia,DomProvincia,NomeMerce) "
-                        SQLb &= "VALUES (?,'','','',#" & Date.Now.Date & "#,"
+                        SQLb &= "VALUES (?,'','','',#" & Date.Now.Date.ToString("MM/dd/yyyy", System.Globalization.CultureInfo.InvariantCulture) & "#,"
                         SQLb &= "'','','','','',"
                         SQLb &= "'','','','','',"
                         SQLb &= "'','','','','',"
                         SQLb &= "'','','','','',"
-                        SQLb &= "'','','','',#" & Date.Now.Date & "#,"
+                        SQLb &= "'','','','',#" & Date.Now.Date.ToString("MM/dd/yyyy", System.Globalization.CultureInfo.InvariantCulture) & "#,"
                         SQLb &= "'','',?)"
 
 
