@@ -594,7 +594,7 @@ L0:
             Dim Nome As String = DataGridView1.Item(1, t).Value
             If Nome = "" Then Nome = DataGridView1.Item(2, t).Value & " " & DataGridView1.Item(3, t).Value
             If DataGridView1.Item(6, t).Value <> "" Then
-                ElencoVCF = ElencoVCF & "BEGIN:VCARD" & vbCrLf & "VERSION:2.1" & vbCrLf & "N:" & Nome & ";;;;" & vbCrLf & "FN:" & Nome & vbCrLf & "TEL;CELLULARE:" & DataGridView1.Item(6, t).Value & vbCrLf & "END:VCARD" & vbCrLf
+                ElencoVCF = ElencoVCF & "BEGIN:VCARD" & vbCrLf & "VERSION:2.1" & vbCrLf & "N:" & Nome & ";;;;" & vbCrLf & "FN:" & Nome & vbCrLf & "TEL;CELL:" & DataGridView1.Item(6, t).Value & vbCrLf & "END:VCARD" & vbCrLf
             End If
         Next
         If DataGridView1.RowCount = 0 Then
@@ -602,7 +602,7 @@ L0:
         ElseIf ElencoVCF = "" Then
             MsgBox("Nessun contatto visualizzato ha un numero di cellulare!", MsgBoxStyle.Exclamation)
         ElseIf FolderBrowserDialog1.ShowDialog() = DialogResult.OK Then
-            IO.File.AppendAllText(FolderBrowserDialog1.SelectedPath & "\Rubrica.vcf", ElencoVCF)
+            IO.File.WriteAllText(FolderBrowserDialog1.SelectedPath & "\Rubrica.vcf", ElencoVCF)
             MsgBox("File creato.", MsgBoxStyle.Information)
         End If
     End Sub
