@@ -207,14 +207,16 @@ errore:
         If RadioButton4.Checked = True Then filtro = "CodiceFiscale"
         If RadioButton10.Checked = True Then
             filtro = "Cognome"
-            Anteprima = " AND Nota1 LIKE '%" & campo & "%' "
+            campo = campo.Replace("'", "''")
+            Anteprima = " AND (Nota1 LIKE '%" & campo & "%' "
             Anteprima = Anteprima & " OR Nota2 LIKE '%" & campo & "%' "
             Anteprima = Anteprima & " OR Nota3 LIKE '%" & campo & "%' "
-            Anteprima = Anteprima & " OR Nota4 LIKE '%" & campo & "%' "
+            Anteprima = Anteprima & " OR Nota4 LIKE '%" & campo & "%') "
             campo = ""
         End If
         campo = campo.Replace("'", "''")
-        Dim comando As String = "SELECT Count(*) FROM Anagrafica WHERE " & filtroPrima & filtro & " LIKE '%" & campo & "%'" & filtroDopo & " "
+        Dim comando As String = "SELECT Count(*) FROM Anagrafica WHERE " & filtroPrima & filtro & " LIKE '%" & campo & "%'" & filtroDopo & Anteprima & " "
+        Try
         Dim cmd As New OleDbCommand(comando, objConnection)
         Dim r As OleDbDataReader = cmd.ExecuteReader()
         r.Read()
@@ -223,7 +225,7 @@ errore:
         r.Close()
 
         If trov > 0 Then
-            comando = "SELECT * FROM Anagrafica WHERE " & filtroPrima & filtro & " LIKE '%" & campo & "%'" & filtroDopo & " ORDER BY " & filtro & ""
+            comando = "SELECT * FROM Anagrafica WHERE " & filtroPrima & filtro & " LIKE '%" & campo & "%'" & filtroDopo & Anteprima & " ORDER BY " & filtro & ""
             Dim cm As New OleDbCommand(comando, objConnection)
             Dim r1 As OleDbDataReader = cm.ExecuteReader()
             Dim i As Integer
@@ -254,9 +256,9 @@ errore:
             Next
             r1.Close()
         End If
-        If trov > 1 Then
+        If DataGridView1.RowCount > 1 Then
             Label3.Text = DataGridView1.RowCount & " elementi trovati"
-        ElseIf trov = 1 Then
+        ElseIf DataGridView1.RowCount = 1 Then
             Label3.Text = DataGridView1.RowCount & " elemento trovato"
         Else
             Label3.Text = "Nessun elemento trovato"
@@ -264,7 +266,9 @@ errore:
             Button3.Enabled = False
             Button5.Enabled = False
         End If
+        Finally
         If objConnection.State = ConnectionState.Open Then objConnection.Close()
+        End Try
     End Sub
 
     Private Sub Button25_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button25.Click
