@@ -154,7 +154,7 @@ Partial Public Class AnagraficaOculista
     If Me.RadioButton20.Checked = True Then
       If Me.TextBox1.Text = "*Mostra Tutti*" Then
         Ricerca = "ID"
-        ss1 = " "
+        ss1 = ""
       Else
         If IsNumeric(Me.TextBox1.Text) = False Then
           Me.TextBox1.Text = 0
@@ -241,6 +241,7 @@ Partial Public Class AnagraficaOculista
 
 errlabel:
     If Err.Number <> 0 Then
+      If objConnection.State = ConnectionState.Open Then objConnection.Close()
       MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString() & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
       Dim FILE_NAME As String = Application.StartupPath & "\Error.log"
       Dim Error1 As String() = New String(17) {}
