@@ -202,6 +202,7 @@ Public Class zAnagraficaClienti
         End If
 L0:
         If Err.Number <> 0 Then
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim nomefileerror As String = Application.StartupPath & "\Error.log"
             Dim stringaerror(17) As String
@@ -522,6 +523,7 @@ L0:
         Dim criterio As String
         Dim criterio1 As String
         Dim modificacriterio2 As String = ""
+        Dim criterioNota As String = ""
 
 
         If TextBox1.Text = "*Mostra Tutti*" Then
@@ -536,10 +538,11 @@ L0:
         If RadioButton4.Checked = True Then modificacriterio2 = "CodiceFiscale"
         If RadioButton10.Checked = True Then
             modificacriterio2 = "Cognome"
-            criterio2 = " AND Nota1 LIKE '%" & criterio & "%' "
-            criterio2 = criterio2 & " OR Nota2 LIKE '%" & criterio & "%' "
-            criterio2 = criterio2 & " OR Nota3 LIKE '%" & criterio & "%' "
-            criterio2 = criterio2 & " OR Nota4 LIKE '%" & criterio & "%' "
+            criterioNota = "%" & criterio & "%"
+            criterio2 = " AND (Nota1 LIKE @nota "
+            criterio2 = criterio2 & " OR Nota2 LIKE @nota "
+            criterio2 = criterio2 & " OR Nota3 LIKE @nota "
+            criterio2 = criterio2 & " OR Nota4 LIKE @nota) "
             criterio = ""
         End If
 
@@ -547,10 +550,12 @@ L0:
         criterio1 = ""
 
         Dim Quanti1 As Integer
-        Selsql = "SELECT Count(*) FROM Anagrafica WHERE " & criterio1 & modificacriterio2 & " LIKE @criterio" & criterio1 & " "
+        Selsql = "SELECT Count(*) FROM Anagrafica WHERE " & criterio1 & modificacriterio2 & " LIKE @criterio" & criterio1 & criterio2 & " "
 
+        Try
         Dim objCommand1 As MySqlCommand = New MySqlCommand(Selsql, objConnection)
         objCommand1.Parameters.AddWithValue("@criterio", "%" & criterio & "%")
+        objCommand1.Parameters.AddWithValue("@nota", criterioNota)
         Dim objDataReader1 As MySqlDataReader = objCommand1.ExecuteReader
         objDataReader1.Read()
 
@@ -559,9 +564,10 @@ L0:
 
         If Quanti1 > 0 Then
 
-            Selsql = "SELECT * FROM Anagrafica WHERE " & criterio1 & modificacriterio2 & " LIKE @criterio" & criterio1 & " ORDER BY " & modificacriterio2 & ""
+            Selsql = "SELECT * FROM Anagrafica WHERE " & criterio1 & modificacriterio2 & " LIKE @criterio" & criterio1 & criterio2 & " ORDER BY " & modificacriterio2 & ""
             Dim Actcommand As MySqlCommand = New MySqlCommand(Selsql, objConnection)
             Actcommand.Parameters.AddWithValue("@criterio", "%" & criterio & "%")
+            Actcommand.Parameters.AddWithValue("@nota", criterioNota)
             Dim ActdataReader As MySqlDataReader = Actcommand.ExecuteReader
             Dim indicepro As Integer
             For indicepro = 0 To Quanti1 - 1
@@ -589,9 +595,9 @@ L0:
             ActdataReader.Close()
         End If
 
-        If Quanti1 > 1 Then
+        If DataGridView1.RowCount > 1 Then
             Label3.Text = DataGridView1.RowCount & " elementi trovati"
-        ElseIf Quanti1 = 1 Then
+        ElseIf DataGridView1.RowCount = 1 Then
             Label3.Text = DataGridView1.RowCount & " elemento trovato"
         Else
             Label3.Text = "Nessun elemento trovato"
@@ -600,10 +606,12 @@ L0:
             Button5.Enabled = False
         End If
 
+        Finally
         'Chiudi connessione
         If objConnection.State = ConnectionState.Open Then
             objConnection.Close()
         End If
+        End Try
     End Sub
 
     Private Sub Button25_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button25.Click
@@ -684,7 +692,9 @@ L0:
         ActdataReader.Read()
         Dim imagepath As String = ActdataReader.Item(10)
         If System.IO.File.Exists(imagepath) Then
-            e.Graphics.DrawImage(Image.FromFile(imagepath), 60, 20, 200, 100)
+            Dim logo As Image = Image.FromFile(imagepath)
+            e.Graphics.DrawImage(logo, 60, 20, 200, 100)
+            logo.Dispose()
 
             stringadaStampare = ActdataReader.Item(1).ToString()
             e.Graphics.DrawString(stringadaStampare, fCorpoB, Brushes.Black, 270, 20)
@@ -734,6 +744,9 @@ L0:
         If objConnection.State = ConnectionState.Open Then
             objConnection.Close()
         End If
+        fCorpo.Dispose()
+        fCorpoB.Dispose()
+        fCorpoT.Dispose()
     End Sub
 
     Private Sub AnagraficaClienti_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
@@ -1026,6 +1039,7 @@ L0:
 
 L0:
         If Err.Number <> 0 Then
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim nomefileerror As String = Application.StartupPath & "\Error.log"
             Dim stringaerror(17) As String
