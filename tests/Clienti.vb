@@ -137,6 +137,54 @@ Public Class Clienti
     End Sub
 
     <Test>
+    Public Sub AnagraficaClientiCercaNoteNelCompleannoENellAnnoETuttiPerCodice()
+        RicercheNote(False)
+    End Sub
+
+    <Test>
+    Public Sub AnagraficaClientiSuMySqlCercaNoteNelCompleanno()
+        RicercheNote(True)
+    End Sub
+
+    ' The notes search (Note) among the clients born on a day; on the Access file also among the
+    ' clients inserted in a year (Solo clienti inseriti nell'anno), and every client by code with
+    ' the box left on *Mostra Tutti*.
+    Private Shared Sub RicercheNote(ByVal remota As Boolean)
+        Dim z As String = If(remota, "z", "")
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Accedi(messaggi)
+        Try
+            If remota Then PassaAMySql(principale)
+            Archivio(remota, "INSERT INTO Anagrafica (RagioneSociale,Cognome,Nome,DataNascita,Nota1,Nota2,Data) VALUES ('','Rossi','Maria','1970-05-01 00:00:00','allergia','','2024-03-01 00:00:00')," &
+                     "('','Bianchi','Luca','1980-05-01 00:00:00','','allergia','2020-03-01 00:00:00'),('','Verdi','Paolo','1975-05-01 00:00:00','','','2024-03-01 00:00:00')")
+            Programma.Premi(principale, "ClientiToolStripMenuItem1")
+            Dim registro As Form = Modulo(z & "AnagraficaClienti")
+            Attendi(Function() registro.Visible)
+            Dim griglia As DataGridView = Casella(registro, "DataGridView1")
+            Dim trovati As Func(Of String) = Function() String.Join(",", griglia.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells(2).Value))
+            CType(Casella(registro, "RadioButton10"), RadioButton).Checked = True ' Note
+            Scrivi(registro, "TextBox1", "allerg")
+            CType(Casella(registro, "DateTimePicker1"), DateTimePicker).Value = New Date(2026, 5, 1)
+            Premi(registro, "Button7")
+            Assert.AreEqual("Bianchi,Rossi", trovati(), "born on the day, by notes")
+            If Not remota Then
+                CType(Casella(registro, "CheckBox24"), CheckBox).Checked = True
+                CType(Casella(registro, "NumericUpDown3"), NumericUpDown).Value = 2024
+                Premi(registro, "Button4")
+                Assert.AreEqual("Rossi", trovati(), "inserted in the year, by notes")
+                CType(Casella(registro, "CheckBox24"), CheckBox).Checked = False
+                CType(Casella(registro, "RadioButton20"), RadioButton).Checked = True ' Codice
+                Scrivi(registro, "TextBox1", "*Mostra Tutti*")
+                Premi(registro, "Button4")
+                Assert.AreEqual("Bianchi,Rossi,Verdi", trovati(), "all by code")
+            End If
+        Finally
+            Esci(principale)
+        End Try
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+    End Sub
+
+    <Test>
     Public Sub SchedaClienteSalvaDatiVisiteLACOcchialiEDettagli()
         SchedaDati(False)
     End Sub
