@@ -101,10 +101,63 @@ Public Class Oculista
         Assert.AreEqual(1, pdf.Length)
         Assert.AreEqual("Studio Oculistico", Sqlite("Database.mdb", "SELECT Nome FROM DatiFatture"))
         Assert.AreEqual("Bianchi|Luca||Firenze" & vbLf & "Rossi|Anna|333123|Firenze", Sqlite("Database.mdb", "SELECT Cognome,Nome,Cell1,DomCitta FROM Anagrafica ORDER BY Cognome"))
-        Assert.AreEqual({"BEGIN:VCARD", "VERSION:2.1", "N:Rossi Anna;;;;", "FN:Rossi Anna", "TEL;CELLULARE:333123", "END:VCARD"}, File.ReadAllLines(Path.Combine(cartella, "Rubrica.vcf")))
+        Assert.AreEqual({"BEGIN:VCARD", "VERSION:2.1", "N:Rossi Anna;;;;", "FN:Rossi Anna", "TEL;CELL:333123", "END:VCARD"}, File.ReadAllLines(Path.Combine(cartella, "Rubrica.vcf")))
         Assert.AreEqual({"Dati salvati.", "Il cliente è stato inserito.", "Il cliente è stato inserito.", "I dati del cliente sono stati modificati.", "File creato.", "Importati 1 contatti dalla rubrica."},
                         messaggi.Where(Function(m) Not m.EndsWith("?")).ToArray())
         StringAssert.StartsWith("Eliminato il paziente  (Verdi Paolo)", Sqlite("Database.mdb", "SELECT Testo FROM Operazioni WHERE Testo LIKE 'Eliminato%'"))
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+    End Sub
+
+    ' Anagrafica Pazienti's searches (the Oculista menu shown as above): the patients born on a day,
+    ' those of them whose notes hold a text, none on a day with no birthday; those born in years that
+    ' cross 2000, read from the tax code; every patient by code with the box left on *Mostra Tutti*,
+    ' by CERCA and by the search plus on the pachymetry of the right eye.
+    <Test>
+    Public Sub AnagraficaPazientiCercaCompleannoNoteAnniCodiceEPachimetria()
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Accedi(messaggi)
+        Try
+            Sqlite("Database.mdb", "INSERT INTO Anagrafica (RagioneSociale,Cognome,Nome,CodiceFiscale,DataNascita,Nota1) VALUES " &
+                   "('','Rossi','Maria','RSSMRA70E41H501X','1970-05-01 00:00:00','allergia'),('','Bianchi','Luca','BNCLCU80E01H501Y','1980-05-01 00:00:00','')," &
+                   "('','Verdi','Paolo','VRDPLA75A05H501Z','1975-01-05 00:00:00',''),('','Neri','Anna','NRENNA03A41H501W','2003-01-01 00:00:00','')")
+            Sqlite("Database.mdb", "UPDATE TORVALIOOpzioni SET Stato1='Entrambe' WHERE Descrizione='MenuOculista'")
+            principale = Riavvia(principale)
+            Sqlite("Database.mdb", "INSERT INTO OC_Pachimetria (IDCliente,Data,Valore_OD,Valore_OS) SELECT ID,'2024-03-01 00:00:00','540','530' FROM Anagrafica WHERE Cognome='Rossi'")
+            Programma.Premi(principale, "AnagraficaToolStripMenuItem")
+            Dim registro As Form = Modulo("AnagraficaOculista")
+            Attendi(Function() registro.Visible)
+            Dim griglia As DataGridView = Casella(registro, "DataGridView1")
+            Dim trovati As Func(Of String) = Function() String.Join(",", griglia.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells(2).Value))
+            CType(Casella(registro, "RadioButton2"), RadioButton).Checked = True ' Cognome
+            Scrivi(registro, "TextBox1", "")
+            Dim giorno As DateTimePicker = Casella(registro, "DateTimePicker1")
+            giorno.Value = New Date(2026, 5, 1)
+            Premi(registro, "Button7")
+            Assert.AreEqual("Bianchi,Rossi", trovati(), "born on the day")
+            CType(Casella(registro, "RadioButton10"), RadioButton).Checked = True ' Note Generiche
+            Scrivi(registro, "TextBox1", "allerg")
+            Premi(registro, "Button7")
+            Assert.AreEqual("Rossi", trovati(), "born on the day, by notes")
+            giorno.Value = New Date(2026, 2, 2)
+            Premi(registro, "Button7")
+            Assert.AreEqual("Nessun elemento trovato", Casella(registro, "Label3").Text)
+            CType(Casella(registro, "NumericUpDown1"), NumericUpDown).Value = 1978
+            CType(Casella(registro, "NumericUpDown2"), NumericUpDown).Value = 2005
+            Premi(registro, "Button18")
+            Assert.AreEqual("Bianchi,Neri", trovati(), "born from 1978 to 2005")
+            CType(Casella(registro, "RadioButton20"), RadioButton).Checked = True ' Codice
+            Scrivi(registro, "TextBox1", "*Mostra Tutti*")
+            Premi(registro, "Button4")
+            Assert.AreEqual("Bianchi,Neri,Rossi,Verdi", trovati(), "all by code")
+            CType(Casella(registro, "RadioButtonRicAE"), RadioButton).Checked = True ' Altri Esami
+            CType(Casella(registro, "ComboBoxRicAE"), ComboBox).SelectedItem = "Pachimetria"
+            CType(Casella(registro, "ComboBoxRicAE_Occhio"), ComboBox).SelectedItem = "OD"
+            Scrivi(registro, "TextBox2", "540")
+            Premi(registro, "Button10")
+            Assert.AreEqual("Rossi", trovati(), "all by code, plus the pachymetry")
+        Finally
+            Esci(principale)
+        End Try
         Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
     End Sub
 
