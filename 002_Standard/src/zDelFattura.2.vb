@@ -36,8 +36,8 @@ Partial Public Class zDelFattura
 
 
     Private Sub riempidaticlienti()
-        ' Any failure below, including a missing record, jumps to Err_Primary and skips the close
-        ' at the end.
+        ' Any failure below, including a missing record, jumps to Err_Primary, where the
+        ' connection is closed as on the normal path.
         On Error GoTo Err_Primary
         If objConnectionbis.State = ConnectionState.Closed Then
             objConnectionbis.Open()
@@ -69,12 +69,13 @@ REM RICERCO LA SCHEDA DEL CLIENTE SELEZIONATO NELLA COMBO
         objReader.Close()
 REM  TROVO IL CERCA IL CLIENTE DELLA FATTURA
         Dim STC As Integer
-        sSQL = "SELECT ID FROM Fatture WHERE (Numero=@Numero AND Anno=@Anno)"
+        sSQL = "SELECT ID FROM Fatture WHERE (Numero=@Numero AND Anno=@Anno AND Numerazione=@Numerazione)"
         Dim objcmd As MySqlCommand
         Dim objReadercc As MySqlDataReader
         objcmd = New MySqlCommand(sSQL, objConnectionbis)
         objcmd.Parameters.AddWithValue("@Numero", ComboBox7.Text)
         objcmd.Parameters.AddWithValue("@Anno", ComboBox1.Text)
+        objcmd.Parameters.AddWithValue("@Numerazione", ComboBox10.Text)
         objReadercc = objcmd.ExecuteReader()
         objReadercc.Read()
         STC = objReadercc(0)
@@ -115,12 +116,11 @@ REM CERCO CLIENTE FATTURA
             RadioButton2.Checked = True
         End If
 
+' A successful run falls through to here with Err.Number at 0, so nothing is shown or logged.
+Err_Primary:
         If objConnectionbis.State = ConnectionState.Open Then
             objConnectionbis.Close()
         End If
-
-' A successful run falls through to here with Err.Number at 0, so nothing is shown or logged.
-Err_Primary:
         If Err.Number <> 0 Then
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbNewLine & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim riga As String
