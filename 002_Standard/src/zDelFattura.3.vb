@@ -68,7 +68,9 @@ Partial Public Class zDelFattura
         ' logo with 10-unit spacing. Otherwise it prints in bold at 25-unit spacing with no image.
         Logo = Lettore(10)
         If System.IO.File.Exists(Logo) = True Then
-            e.Graphics.DrawImage(Image.FromFile(Logo), 40, 10, 200, 100)
+            Dim ImgLogo As Image = Image.FromFile(Logo)
+            e.Graphics.DrawImage(ImgLogo, 40, 10, 200, 100)
+            ImgLogo.Dispose()
             stringa_print = Lettore(1).ToString
             e.Graphics.DrawString(stringa_print, Fnt5, Brushes.Black, 40, 111)
             stringa_print = Lettore(2).ToString & "   N° " & Lettore(3).ToString
@@ -230,9 +232,9 @@ Partial Public Class zDelFattura
 
                 Else
                     ' This is the number of 35-character lines for the description. For a length
-                    ' of 80 it is Int(2.22) + 1 = 3, giving chunks of 35, 35 and 10; for a length
+                    ' of 80 it is Int(2.29) + 1 = 3, giving chunks of 35, 35 and 10; for a length
                     ' of 72 it gives 35, 35 and 2.
-                    M = Int((DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length / 36)) + 1
+                    M = Int((DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length / 35)) + 1
                     Dim n As Integer
                     Dim q As Integer = 0
                     For n = 0 To M - 1
@@ -335,7 +337,7 @@ Partial Public Class zDelFattura
                     If UBound(Split(I4, ",")) = 1 Then
                         If tI4.LastIndexOf(",") = tI4.Length - 2 Then
                             x = 10
-                            y = "0"
+                            If CStr(I4).LastIndexOf(",") = CStr(I4).Length - 2 Then y = "0" Else y = ""
                         ElseIf tI4.LastIndexOf(",") = tI4.Length - 1 Then
                             x = 20
                             y = "00"
@@ -358,7 +360,7 @@ Partial Public Class zDelFattura
                     If UBound(Split(I5, ",")) = 1 Then
                         If tI5.LastIndexOf(",") = tI5.Length - 2 Then
                             x = 10
-                            y = "0"
+                            If CStr(I5).LastIndexOf(",") = CStr(I5).Length - 2 Then y = "0" Else y = ""
                         ElseIf tI5.LastIndexOf(",") = tI5.Length - 1 Then
                             x = 20
                             y = "00"
@@ -378,7 +380,7 @@ Partial Public Class zDelFattura
                     If UBound(Split(I2, ",")) = 1 Then
                         If tI2.LastIndexOf(",") = tI2.Length - 2 Then
                             x = 10
-                            y = "0"
+                            If CStr(I2).LastIndexOf(",") = CStr(I2).Length - 2 Then y = "0" Else y = ""
                         ElseIf tI2.LastIndexOf(",") = tI2.Length - 1 Then
                             x = 20
                             y = "00"
@@ -395,7 +397,7 @@ Partial Public Class zDelFattura
                     If UBound(Split(I10, ",")) = 1 Then
                         If tI10.LastIndexOf(",") = tI10.Length - 2 Then
                             x = 10
-                            y = "0"
+                            If CStr(I10).LastIndexOf(",") = CStr(I10).Length - 2 Then y = "0" Else y = ""
                         ElseIf tI10.LastIndexOf(",") = tI10.Length - 1 Then
                             x = 20
                             y = "00"
@@ -414,7 +416,7 @@ Partial Public Class zDelFattura
                     If UBound(Split(I6, ",")) = 1 Then
                         If tI6.LastIndexOf(",") = tI6.Length - 2 Then
                             x = 10
-                            y = "0"
+                            If CStr(I6).LastIndexOf(",") = CStr(I6).Length - 2 Then y = "0" Else y = ""
                         ElseIf tI6.LastIndexOf(",") = tI6.Length - 1 Then
                             x = 20
                             y = "00"
@@ -431,7 +433,7 @@ Partial Public Class zDelFattura
                     If UBound(Split(tI20, ",")) = 1 Then
                         If tI20.LastIndexOf(",") = tI20.Length - 2 Then
                             x = 10
-                            y = "0"
+                            If CStr(I20).LastIndexOf(",") = CStr(I20).Length - 2 Then y = "0" Else y = ""
                         ElseIf tI20.LastIndexOf(",") = tI20.Length - 1 Then
                             x = 20
                             y = "00"
@@ -450,7 +452,7 @@ Partial Public Class zDelFattura
                     If UBound(Split(I33, ",")) = 1 Then
                         If tI33.LastIndexOf(",") = tI33.Length - 2 Then
                             x = 10
-                            y = "0"
+                            If CStr(I33).LastIndexOf(",") = CStr(I33).Length - 2 Then y = "0" Else y = ""
                         ElseIf tI33.LastIndexOf(",") = tI33.Length - 1 Then
                             x = 20
                             y = "00"
@@ -470,7 +472,7 @@ Partial Public Class zDelFattura
             If UBound(Split(i3, ",")) = 1 Then
                 If bdu3.LastIndexOf(",") = bdu3.Length - 2 Then
                     x = 10
-                    y = "0"
+                    If CStr(i3).LastIndexOf(",") = CStr(i3).Length - 2 Then y = "0" Else y = ""
                 ElseIf bdu3.LastIndexOf(",") = bdu3.Length - 1 Then
                     x = 20
                     y = "00"
@@ -488,7 +490,7 @@ Partial Public Class zDelFattura
             If UBound(Split(imponibile1, ",")) = 1 Then
                 If ts.LastIndexOf(",") = ts.Length - 2 Then
                     x = 10
-                    y = "0"
+                    If CStr(imponibile1).LastIndexOf(",") = CStr(imponibile1).Length - 2 Then y = "0" Else y = ""
                 ElseIf ts.LastIndexOf(",") = ts.Length - 1 Then
                     x = 20
                     y = "00"
@@ -505,11 +507,11 @@ Partial Public Class zDelFattura
             ' raises and jumps to Gestione. For example, 1000 - 50 + 10 + 0 + 5 = 965.
             Dim Totfattdafatt As Double = (imponibile1 - i3 + (TextBox15.Text * 1) + (TextBox16.Text * 1) + (TextBox17.Text * 1))
 
-            Tx = Totfattdafatt.ToString.Substring(0, Tx.ToString.IndexOf(",") + 2)
+            Tx = Totfattdafatt.ToString.Substring(0, Totfattdafatt.ToString.IndexOf(",") + 2)
             If UBound(Split(Totfattdafatt, ",")) = 1 Then
                 If Tx.LastIndexOf(",") = Tx.Length - 2 Then
                     x = 10
-                    y = "0"
+                    If CStr(Totfattdafatt).LastIndexOf(",") = CStr(Totfattdafatt).Length - 2 Then y = "0" Else y = ""
                 ElseIf Tx.LastIndexOf(",") = Tx.Length - 1 Then
                     x = 20
                     y = "00"
@@ -528,7 +530,7 @@ Partial Public Class zDelFattura
             If UBound(Split(iva100, ",")) = 1 Then
                 If bdu.LastIndexOf(",") = bdu.Length - 2 Then
                     x = 10
-                    y = "0"
+                    If CStr(iva100).LastIndexOf(",") = CStr(iva100).Length - 2 Then y = "0" Else y = ""
                 ElseIf bdu.LastIndexOf(",") = bdu.Length - 1 Then
                     x = 20
                     y = "00"
@@ -657,6 +659,12 @@ Gestione:
             File.AppendAllText(path, Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & _
                        " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
         End If
+        Fnt.Dispose()
+        Fnt1.Dispose()
+        Fnt2.Dispose()
+        Fnt3.Dispose()
+        Fnt4.Dispose()
+        Fnt5.Dispose()
     End Sub
 
 
