@@ -98,6 +98,7 @@ Partial Public Class zDelFattura
         End If
 riempiMisuraerrore:
         If Err.Number Then
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             ' Appends one line to Error.log beside the executable: day/month/year Ora:hour:minute,
             ' then the error number, form name and description. The array has room for 18 parts;
@@ -156,6 +157,7 @@ riempiMisuraerrore:
         End If
 riempiPagamentoerrore:
         If Err.Number Then
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim FILE_NAME As String = Application.StartupPath & "\Error.log"
             Dim errore(17) As String
@@ -321,9 +323,8 @@ riempiPagamentoerrore:
         On Error Resume Next
         Dim importo As Double
         Dim scontotesto As Double
-        ' Here TextBox14 is compared with TextBox12 alone, without the quantity.
         importo = (TextBox14.Text)
-        scontotesto = ((TextBox12.Text))
+        scontotesto = ((TextBox12.Text * 1) * TextBox10.Text)
         If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And Not importo > scontotesto Then
             Button5.Enabled = True
         Else
@@ -336,7 +337,7 @@ riempiPagamentoerrore:
         Dim importo As Double
         Dim scontotesto As Double
         importo = (TextBox14.Text)
-        scontotesto = ((TextBox12.Text))
+        scontotesto = ((TextBox12.Text * 1) * TextBox10.Text)
         If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And Not importo > scontotesto Then
             Button5.Enabled = True
         Else
@@ -370,8 +371,9 @@ riempiPagamentoerrore:
         End If
         ' inserisciriga must run before aggiornatotali, which reads only the last row of
         ' DataGridView1. Calling aggiornatotali on its own would count that row a second time.
+        Dim righe As Integer = DataGridView1.Rows.Count
         inserisciriga()
-        aggiornatotali()
+        If DataGridView1.Rows.Count > righe Then aggiornatotali()
     End Sub
 
     Private Sub aggiornatotali()
@@ -410,6 +412,7 @@ riempiPagamentoerrore:
 
     Private Sub inserisciriga()
         On Error GoTo inserisciRigaerrore
+        Dim righe As Integer = DataGridView1.Rows.Count
         Dim appnumero As Object
         DataGridView1.Rows.Add(1)
         ' Exactly one comma means the price already has decimals. Otherwise ",00" is appended, so
@@ -471,6 +474,7 @@ inserisciRigaerrore:
             errore(12) = " - Descrizione Tecnica: " & Err.Description
             errore(13) = vbCrLf
             System.IO.File.AppendAllText(FILE_NAME, String.Concat(errore))
+            If DataGridView1.Rows.Count > righe Then DataGridView1.Rows.RemoveAt(DataGridView1.Rows.Count - 1)
         End If
     End Sub
 
