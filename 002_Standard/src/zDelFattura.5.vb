@@ -22,7 +22,7 @@ Partial Public Class zDelFattura
                 Dim rigaIva As Integer
                 rigaIva = 0
                 Dim aliquota As Integer
-                Dim ivaRiga As String = DataGridView1.Rows.Item(DataGridView1.CurrentRow.Index).Cells(5).Value.ToString()
+                Dim ivaRiga As String = DataGridView1.Rows.Item(DataGridView1.CurrentRow.Index).Cells(6).Value.ToString()
                 ' ivaRiga is text compared with the integer rates FIVA1..FIVA4. A rate matching
                 ' none of them leaves rigaIva at 0, so the amounts come off the first summary row.
                 Select Case ivaRiga
@@ -39,15 +39,15 @@ Partial Public Class zDelFattura
                         rigaIva = 3
                         aliquota = FIVA4
                 End Select
-                ' The line's values are subtracted from its rate row in the VAT summary (cell 4
-                ' from column 0, cell 6 from column 2, cell 7 from column 3) and from the totals
+                ' The line's values are subtracted from its rate row in the VAT summary (cell 5
+                ' from column 0, cell 7 from column 2, cell 8 from column 3) and from the totals
                 ' in DataGridView3. This must happen before RemoveAt, because every value is read
                 ' through CurrentRow.
-                DataGridView2.Rows.Item(rigaIva).Cells(0).Value = DataGridView2.Rows.Item(rigaIva).Cells(0).Value - DataGridView1.Rows.Item(DataGridView1.CurrentRow.Index).Cells(4).Value
-                DataGridView2.Rows.Item(rigaIva).Cells(2).Value = DataGridView2.Rows.Item(rigaIva).Cells(2).Value - DataGridView1.Rows.Item(DataGridView1.CurrentRow.Index).Cells(6).Value
-                DataGridView2.Rows.Item(rigaIva).Cells(3).Value = DataGridView2.Rows.Item(rigaIva).Cells(3).Value - DataGridView1.Rows.Item(DataGridView1.CurrentRow.Index).Cells(7).Value
-                DataGridView3.Rows.Item(0).Cells(0).Value = DataGridView3.Rows.Item(0).Cells(0).Value - DataGridView1.Rows.Item(DataGridView1.CurrentRow.Index).Cells(6).Value
-                DataGridView3.Rows.Item(0).Cells(1).Value = DataGridView3.Rows.Item(0).Cells(1).Value - DataGridView1.Rows.Item(DataGridView1.CurrentRow.Index).Cells(7).Value
+                DataGridView2.Rows.Item(rigaIva).Cells(0).Value = DataGridView2.Rows.Item(rigaIva).Cells(0).Value - DataGridView1.Rows.Item(DataGridView1.CurrentRow.Index).Cells(5).Value
+                DataGridView2.Rows.Item(rigaIva).Cells(2).Value = DataGridView2.Rows.Item(rigaIva).Cells(2).Value - DataGridView1.Rows.Item(DataGridView1.CurrentRow.Index).Cells(7).Value
+                DataGridView2.Rows.Item(rigaIva).Cells(3).Value = DataGridView2.Rows.Item(rigaIva).Cells(3).Value - DataGridView1.Rows.Item(DataGridView1.CurrentRow.Index).Cells(8).Value
+                DataGridView3.Rows.Item(0).Cells(0).Value = DataGridView3.Rows.Item(0).Cells(0).Value - DataGridView1.Rows.Item(DataGridView1.CurrentRow.Index).Cells(7).Value
+                DataGridView3.Rows.Item(0).Cells(1).Value = DataGridView3.Rows.Item(0).Cells(1).Value - DataGridView1.Rows.Item(DataGridView1.CurrentRow.Index).Cells(8).Value
                 DataGridView1.Rows.RemoveAt(DataGridView1.CurrentRow.Index)
                 ' Once the last line is gone, the summary is reset to "0,00" text instead of the
                 ' running difference, and the delete button is turned off.
@@ -220,10 +220,10 @@ errHandler:
         TextBox11.Text = stringa01
         TextBox12.Text = stringa02
         sqlReader.Close()
+errHandler:
         If objConnection.State = ConnectionState.Open Then
             objConnection.Close()
         End If
-errHandler:
         If Err.Number Then
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             'Write Error to Log File
@@ -413,8 +413,8 @@ errHandler:
     End Sub
 
     Private Sub TextBox15_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBox15.MouseClick
-        If TextBox12.Text = "0,00" Then
-            TextBox12.Text = ""
+        If TextBox15.Text = "0,00" Then
+            TextBox15.Text = ""
         End If
     End Sub
 
@@ -426,8 +426,8 @@ errHandler:
     End Sub
 
     Private Sub TextBox16_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBox16.MouseClick
-        If TextBox12.Text = "0,00" Then
-            TextBox12.Text = ""
+        If TextBox16.Text = "0,00" Then
+            TextBox16.Text = ""
         End If
     End Sub
 
@@ -439,8 +439,8 @@ errHandler:
     End Sub
 
     Private Sub TextBox17_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBox17.MouseClick
-        If TextBox12.Text = "0,00" Then
-            TextBox12.Text = ""
+        If TextBox17.Text = "0,00" Then
+            TextBox17.Text = ""
         End If
     End Sub
 
