@@ -106,7 +106,7 @@ Partial Public Class zDelFattura
                 'importo lordo
                 prezzoTT = (leggirighe.Item(4) * leggirighe.Item(5)) - leggirighe.Item(7) + ((leggirighe.Item(4) * leggirighe.Item(5)) - leggirighe.Item(7)) * leggirighe.Item(6)
                 'importo netto
-                If Int(DataGridView1.Rows(i).Cells(7).Value) <> 0 Then
+                If DataGridView1.Rows(i).Cells(7).Value <> 0 Then
 
                     Dim PUNOCS As Double = importonetto2
                     Dim scttval As Double = DataGridView1.Rows(i).Cells(7).Value
@@ -190,6 +190,7 @@ Partial Public Class zDelFattura
 ' Any failure above lands here, shows a message and appends a line to Error.log in the application
 ' folder.
 generroerrore:
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
 
         MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbNewLine & "Contattare il Fornitore del Software per segnalare l'errore.")
         Dim sFilenameOLD2 As String = Application.StartupPath & "\Error.log"
@@ -340,13 +341,13 @@ generroerrore:
         objCommand.Connection = objConnection
 
 
-        ' Matches on number and year only, not numbering. When several rows match, only the first
-        ' one read is used.
-        Dim sql As String = "SELECT ID FROM Fatture WHERE (Numero=@Numero AND Anno=@Anno)"
+        ' Matches on number, year and numbering, as the invoice lines are looked up.
+        Dim sql As String = "SELECT ID FROM Fatture WHERE (Numero=@Numero AND Anno=@Anno AND Numerazione=@Numerazione)"
 
         Dim objCommandID As New MySqlCommand(sql, objConnection)
         objCommandID.Parameters.AddWithValue("@Numero", ComboBox7.Text)
         objCommandID.Parameters.AddWithValue("@Anno", ComboBox1.Text)
+        objCommandID.Parameters.AddWithValue("@Numerazione", ComboBox10.Text)
 
         Dim readerID As MySqlDataReader
 
@@ -401,6 +402,7 @@ generroerrore:
         Exit Sub
 
 poo:
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
 
         MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbNewLine & "Contattare il Fornitore del Software per segnalare l'errore.")
         Dim sFilenameOLD2 As String = Application.StartupPath & "\Error.log"
