@@ -30,9 +30,8 @@ Partial Public Class zDelFattura
         ' The background image goes first so that all the text is drawn on top of it.
         e.Graphics.DrawImage(ArcImg.PictureBox1.Image, 0, 0, 800, 1200)
 
-        ' From here on, an error jumps straight to L0. The rest of the page is skipped, and so are
-        ' the counter updates and the connection close. HasMorePages stays False, so printing
-        ' stops.
+        ' From here on, an error jumps straight to L0. The rest of the page is skipped, the
+        ' counters and the connection are reset there, and printing stops.
         On Error GoTo L0
 
         'guardo se ho le informazioni sul cliente
@@ -69,7 +68,9 @@ Partial Public Class zDelFattura
         Dim Exist As Boolean
         Exist = File.Exists(Logo)
         If Exist = True Then
-            e.Graphics.DrawImage(Image.FromFile(Logo), 40, 10, 200, 100)
+            Dim ImgLogo As Image = Image.FromFile(Logo)
+            e.Graphics.DrawImage(ImgLogo, 40, 10, 200, 100)
+            ImgLogo.Dispose()
             Ritorno = Dr.Item(1).ToString
             e.Graphics.DrawString(Ritorno, New7B, Brushes.Black, 40, 111)
             Ritorno = Dr.Item(2).ToString & "   N° " & Dr.Item(3).ToString
@@ -300,7 +301,7 @@ Partial Public Class zDelFattura
                     If UBound(Split(Iva1, ",")) = 1 Then
                         If PrezzoStringaCorretta.LastIndexOf(",") = PrezzoStringaCorretta.Length - 2 Then
                             VirgolaS = 10
-                            VirgolaS1 = "0"
+                            If CStr(Iva1).LastIndexOf(",") = CStr(Iva1).Length - 2 Then VirgolaS1 = "0" Else VirgolaS1 = ""
                         ElseIf PrezzoStringaCorretta.LastIndexOf(",") = PrezzoStringaCorretta.Length - 1 Then
                             VirgolaS = 20
                             VirgolaS1 = "00"
@@ -325,7 +326,7 @@ Partial Public Class zDelFattura
                     If UBound(Split(Iva2, ",")) = 1 Then
                         If PrezzoStringaCorretta1.LastIndexOf(",") = PrezzoStringaCorretta1.Length - 2 Then
                             VirgolaS = 10
-                            VirgolaS1 = "0"
+                            If CStr(Iva2).LastIndexOf(",") = CStr(Iva2).Length - 2 Then VirgolaS1 = "0" Else VirgolaS1 = ""
                         ElseIf PrezzoStringaCorretta1.LastIndexOf(",") = PrezzoStringaCorretta1.Length - 1 Then
                             VirgolaS = 20
                             VirgolaS1 = "00"
@@ -349,7 +350,7 @@ Partial Public Class zDelFattura
                     If UBound(Split(Sconto1, ",")) = 1 Then
                         If Sconto1S.LastIndexOf(",") = Sconto1S.Length - 2 Then
                             VirgolaS = 10
-                            VirgolaS1 = "0"
+                            If CStr(Sconto1).LastIndexOf(",") = CStr(Sconto1).Length - 2 Then VirgolaS1 = "0" Else VirgolaS1 = ""
                         ElseIf Sconto1S.LastIndexOf(",") = Sconto1S.Length - 1 Then
                             VirgolaS = 20
                             VirgolaS1 = "00"
@@ -369,7 +370,7 @@ Partial Public Class zDelFattura
                     If UBound(Split(Iva3, ",")) = 1 Then
                         If PrezzoStringaCorretta3.LastIndexOf(",") = PrezzoStringaCorretta3.Length - 2 Then
                             VirgolaS = 10
-                            VirgolaS1 = "0"
+                            If CStr(Iva3).LastIndexOf(",") = CStr(Iva3).Length - 2 Then VirgolaS1 = "0" Else VirgolaS1 = ""
                         ElseIf PrezzoStringaCorretta3.LastIndexOf(",") = PrezzoStringaCorretta3.Length - 1 Then
                             VirgolaS = 20
                             VirgolaS1 = "00"
@@ -390,7 +391,7 @@ Partial Public Class zDelFattura
                     If UBound(Split(Sconto2, ",")) = 1 Then
                         If Sconto2S.LastIndexOf(",") = Sconto2S.Length - 2 Then
                             VirgolaS = 10
-                            VirgolaS1 = "0"
+                            If CStr(Sconto2).LastIndexOf(",") = CStr(Sconto2).Length - 2 Then VirgolaS1 = "0" Else VirgolaS1 = ""
                         ElseIf Sconto2S.LastIndexOf(",") = Sconto2S.Length - 1 Then
                             VirgolaS = 20
                             VirgolaS1 = "00"
@@ -408,7 +409,7 @@ Partial Public Class zDelFattura
                     If UBound(Split(PrezzoStringaCorretta4, ",")) = 1 Then
                         If PrezzoStringaCorretta4.LastIndexOf(",") = PrezzoStringaCorretta4.Length - 2 Then
                             VirgolaS = 10
-                            VirgolaS1 = "0"
+                            If CStr(Iva4).LastIndexOf(",") = CStr(Iva4).Length - 2 Then VirgolaS1 = "0" Else VirgolaS1 = ""
                         ElseIf PrezzoStringaCorretta4.LastIndexOf(",") = PrezzoStringaCorretta4.Length - 1 Then
                             VirgolaS = 20
                             VirgolaS1 = "00"
@@ -429,7 +430,7 @@ Partial Public Class zDelFattura
                     If UBound(Split(Sconto3, ",")) = 1 Then
                         If Sconto3S.LastIndexOf(",") = Sconto3S.Length - 2 Then
                             VirgolaS = 10
-                            VirgolaS1 = "0"
+                            If CStr(Sconto3).LastIndexOf(",") = CStr(Sconto3).Length - 2 Then VirgolaS1 = "0" Else VirgolaS1 = ""
                         ElseIf Sconto3S.LastIndexOf(",") = Sconto3S.Length - 1 Then
                             VirgolaS = 20
                             VirgolaS1 = "00"
@@ -453,7 +454,7 @@ Partial Public Class zDelFattura
             If UBound(Split(TotaleIvaSconto, ",")) = 1 Then
                 If TotaleIvaSconto6.LastIndexOf(",") = TotaleIvaSconto6.Length - 2 Then
                     VirgolaS = 10
-                    VirgolaS1 = "0"
+                    If CStr(TotaleIvaSconto).LastIndexOf(",") = CStr(TotaleIvaSconto).Length - 2 Then VirgolaS1 = "0" Else VirgolaS1 = ""
                 ElseIf TotaleIvaSconto6.LastIndexOf(",") = TotaleIvaSconto6.Length - 1 Then
                     VirgolaS = 20
                     VirgolaS1 = "00"
@@ -475,7 +476,7 @@ Partial Public Class zDelFattura
             If UBound(Split(Totale, ",")) = 1 Then
                 If Totale1.LastIndexOf(",") = Totale1.Length - 2 Then
                     VirgolaS = 10
-                    VirgolaS1 = "0"
+                    If CStr(Totale).LastIndexOf(",") = CStr(Totale).Length - 2 Then VirgolaS1 = "0" Else VirgolaS1 = ""
                 ElseIf Totale1.LastIndexOf(",") = Totale1.Length - 1 Then
                     VirgolaS = 20
                     VirgolaS1 = "00"
@@ -500,7 +501,7 @@ Partial Public Class zDelFattura
             If UBound(Split(TotaleCompleto, ",")) = 1 Then
                 If TotaleStringaCorretta.LastIndexOf(",") = TotaleStringaCorretta.Length - 2 Then
                     VirgolaS = 10
-                    VirgolaS1 = "0"
+                    If CStr(TotaleCompleto).LastIndexOf(",") = CStr(TotaleCompleto).Length - 2 Then VirgolaS1 = "0" Else VirgolaS1 = ""
                 ElseIf TotaleStringaCorretta.LastIndexOf(",") = TotaleStringaCorretta.Length - 1 Then
                     VirgolaS = 20
                     VirgolaS1 = "00"
@@ -521,7 +522,7 @@ Partial Public Class zDelFattura
             If UBound(Split(ImportoIva, ",")) = 1 Then
                 If ImportoIva2.LastIndexOf(",") = ImportoIva2.Length - 2 Then
                     VirgolaS = 10
-                    VirgolaS1 = "0"
+                    If CStr(ImportoIva).LastIndexOf(",") = CStr(ImportoIva).Length - 2 Then VirgolaS1 = "0" Else VirgolaS1 = ""
                 ElseIf ImportoIva2.LastIndexOf(",") = ImportoIva2.Length - 1 Then
                     VirgolaS = 20
                     VirgolaS1 = "00"
@@ -628,7 +629,6 @@ Partial Public Class zDelFattura
             NumPagParziale = NumPagParziale + 1
 
         End If
-        ' The connection is closed only when the page finishes without an error.
         If objConnection.State = ConnectionState.Open Then
             objConnection.Close()
         End If
@@ -639,7 +639,21 @@ L0:     If Err.Number <> 0 Then
             ' The error is appended to Error.log in the startup folder. The date and time are
             ' built from unpadded parts, for example 5/3/2024 Ora:9:7.
             File.AppendAllText(Application.StartupPath & "\Error.log", Now.Day.ToString & "/" & Now.Month.ToString & "/" & Now.Year.ToString & " Ora:" & CStr(Now.Hour) & ":" & CStr(Now.Minute) & " - Error Number: " & CStr(Err.Number) & " Line:" & CStr(Err.Erl) & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
+            e.HasMorePages = False
+            STARTC = 0
+            ENDC = 0
+            NumPagParziale = 1
+            NumeroRighe = DataGridView1.Rows.Count
+            NumPagine = Int(1 + ((DataGridView1.Rows.Count / 20) - 0.01))
+            RIGHEfatte = 0
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
         Else
         End If 'un errore sulla stampa
+        New10.Dispose()
+        New11.Dispose()
+        New11B.Dispose()
+        New12.Dispose()
+        New16B.Dispose()
+        New7B.Dispose()
     End Sub
 End Class
