@@ -85,6 +85,10 @@ Partial Public Class zDelFattura
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString() & vbCrLf & _
                    "Contattare il Fornitore del Software per segnalare l'errore.")
             File.AppendAllText(Application.StartupPath & "\Error.log", DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
+        Finally
+            If cn.State = ConnectionState.Open Then
+                cn.Close()
+            End If
         End Try
     End Sub
 
@@ -101,8 +105,9 @@ Partial Public Class zDelFattura
             cn.Open()
         End If
 
+        Try
         ' The combo text is converted to Integer here. Non-numeric text throws, and this method
-        ' has no Try, so the error reaches the caller.
+        ' catches nothing, so the error reaches the caller.
         Cassetto = ComboBox1.Text
         Dim NomeNegozio, ValoreNegozio
 
@@ -141,6 +146,11 @@ Partial Public Class zDelFattura
         cmd_campi.Parameters.AddWithValue("@Numerazione", ComboBox10.Text)
         cmd_campi.Parameters.AddWithValue("@Circuito", Principale.TextBoxCircuitoFatture.Text)
         Dim dr_campi As MySqlDataAdapter = cmd_campi.ExecuteScalar
+        Finally
+            If cn.State = ConnectionState.Open Then
+                cn.Close()
+            End If
+        End Try
     End Sub
     Private Sub PrintPreviewDialog1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PrintPreviewDialog1.Load
 
