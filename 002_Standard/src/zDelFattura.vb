@@ -372,10 +372,10 @@ Gestione:
             objReader.Close()
         End If
         'disconnetto
+Gestione:
         If objConnection.State = ConnectionState.Open Then
             objConnection.Close()
         End If
-Gestione:
         If Err.Number <> 0 Then
             Call MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbNewLine & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim myFile As String = Application.StartupPath & "\Error.log"
