@@ -207,6 +207,40 @@ Public Class Fatture
         Next
     End Sub
 
+    ' Cancella Fattura on invoice 1 of March 2025 of the blank series, while series A has its own
+    ' invoice 1 of 2025 to another client: the client shown is the invoice's own, and its row with
+    ' a discount under one euro is totalled as (2 x 10,00 - 0,50) + 22% VAT.
+    <Test>
+    Public Sub DelFatturaMostraClienteERigheDellaSuaNumerazione()
+        CancellaFatturaDellaNumerazione(False)
+    End Sub
+
+    <Test>
+    Public Sub zDelFatturaMostraClienteERigheDellaSuaNumerazione()
+        CancellaFatturaDellaNumerazione(True)
+    End Sub
+
+    Private Sub CancellaFatturaDellaNumerazione(ByVal remoto As Boolean)
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Try
+            Dim form As Form = ApriLavoro(principale, remoto, messaggi, DatiSocietari & DueClienti & Tabelle &
+                "INSERT INTO Fatture (Numero,Giorno,Mese,Anno,Pagamento,ST,SIN,SIM,ARTIVA,Numerazione,IPC,MarchioCE) VALUES (1,5,3,2025,'Contanti','0,00','0,00','0,00','','A',0,'SI'),(1,10,3,2025,'Contanti','0,00','0,00','0,00','',' ',0,'SI');" &
+                "INSERT INTO ClienteFattura (Fattura,RagSociale,Cognome,Nome,Via,N,CAP,Città,Piva,CF,Stato,Provincia,Intestazione) VALUES (1,'','Rossi','Mario','','','','','','RSSMRA','','','CN'),(2,'','Verdi','Anna','','','','','','VRDNNA','','','CN');" &
+                "INSERT INTO ContenutoFattura (Fattura,Descrizione,Un,Quantità,PrezzoUni,AliquotaIVA,Sconto,CODICE,Prez3) VALUES (1,'Montatura','pz',1,100,0.22,0,'',100),(2,'Lenti','pz',2,10,0.22,0.5,'',10);",
+                "ToolStripMenuItem4", "DelFattura")
+            ScegliDocumento(form)
+            Assert.AreEqual("Verdi|Anna", Casella(form, "TextBox19").Text & "|" & Casella(form, "TextBox21").Text)
+            Dim righe As DataGridView = Casella(form, "DataGridView1")
+            Assert.AreEqual("Lenti|2|10,00|0,50|23,79", String.Join("|", {3, 1, 4, 7, 8}.Select(Function(c) righe.Rows(0).Cells(c).Value)))
+            Assert.AreEqual("23,79", CType(Casella(form, "DataGridView3"), DataGridView).Rows(0).Cells(1).Value)
+            Assert.AreEqual(0, messaggi.Count, String.Join(" / ", messaggi))
+        Finally
+            Esci(principale)
+        End Try
+        NessunErrore()
+    End Sub
+
     ' Lista Fatture: the list shows invoice 1 of March 2025 with its client, a click on it shows the invoice,
     ' its preview is printed, and (Access only) Genera Fattura Elettronica writes its e-invoice record.
     <Test>
