@@ -241,6 +241,41 @@ Public Class Fatture
         NessunErrore()
     End Sub
 
+    ' Cancella Fattura with the Plus module bought (its print wraps long descriptions): the preview of
+    ' an invoice whose row has a 71-character description, printed, shows the whole description and
+    ' the totals of the page.
+    <Test>
+    Public Sub DelFatturaPlusStampaTuttaLaDescrizioneLunga()
+        StampaDescrizioneLunga(False)
+    End Sub
+
+    <Test>
+    Public Sub zDelFatturaPlusStampaTuttaLaDescrizioneLunga()
+        StampaDescrizioneLunga(True)
+    End Sub
+
+    Private Sub StampaDescrizioneLunga(ByVal remoto As Boolean)
+        Dim pdf As String() = {}
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Try
+            Casella(principale, "TextBox7").Text = "SI"
+            Dim form As Form = ApriLavoro(principale, remoto, messaggi, DatiSocietari & DueClienti & Tabelle & UnaFattura.Replace("'Montatura'", "'Montatura in titanio con aste flessibili e cerniere a molla, nero opaco'"), "ToolStripMenuItem4", "DelFattura")
+            StringAssert.EndsWith("Elimina Fattura Plus", form.Text)
+            ScegliDocumento(form)
+            pdf = StampaPdf(Sub() Clic(form, "Button7")) ' ANTEPRIMA, then its Stampa
+            Assert.AreEqual(0, messaggi.Count, String.Join(" / ", messaggi))
+        Finally
+            Esci(principale)
+        End Try
+        NessunErrore()
+        ' Lines of 35 characters: the 71st, "o", on a third line of its own.
+        Dim testo As String = pdf.Select(Function(f) TestoPdf(f)).FirstOrDefault(Function(t) t.Contains("Montatura in titanio con aste"))
+        Assert.IsNotNull(testo, "PDF")
+        StringAssert.IsMatch("ibili e cerniere a molla, nero opac\s+o ", testo)
+        StringAssert.Contains("244,00", testo)
+    End Sub
+
     ' Lista Fatture: the list shows invoice 1 of March 2025 with its client, a click on it shows the invoice,
     ' its preview is printed, and (Access only) Genera Fattura Elettronica writes its e-invoice record.
     <Test>
