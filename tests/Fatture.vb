@@ -209,7 +209,8 @@ Public Class Fatture
 
     ' Cancella Fattura on invoice 1 of March 2025 of the blank series, while series A has its own
     ' invoice 1 of 2025 to another client: the client shown is the invoice's own, and its row with
-    ' a discount under one euro is totalled as (2 x 10,00 - 0,50) + 22% VAT.
+    ' a discount under one euro is totalled as (2 x 10,00 - 0,50) + 22% VAT, on the screen and on
+    ' the print of its preview.
     <Test>
     Public Sub DelFatturaMostraClienteERigheDellaSuaNumerazione()
         CancellaFatturaDellaNumerazione(False)
@@ -221,12 +222,14 @@ Public Class Fatture
     End Sub
 
     Private Sub CancellaFatturaDellaNumerazione(ByVal remoto As Boolean)
+        Dim pdf As String() = {}
         Dim messaggi As New List(Of String)
         Dim principale As Standard.Principale = Accedi(messaggi)
         Try
             Dim form As Form = ApriLavoro(principale, remoto, messaggi, DatiSocietari & DueClienti & Tabelle &
                 "INSERT INTO Fatture (Numero,Giorno,Mese,Anno,Pagamento,ST,SIN,SIM,ARTIVA,Numerazione,IPC,MarchioCE) VALUES (1,5,3,2025,'Contanti','0,00','0,00','0,00','','A',0,'SI'),(1,10,3,2025,'Contanti','0,00','0,00','0,00','',' ',0,'SI');" &
                 "INSERT INTO ClienteFattura (Fattura,RagSociale,Cognome,Nome,Via,N,CAP,Città,Piva,CF,Stato,Provincia,Intestazione) VALUES (1,'','Rossi','Mario','','','','','','RSSMRA','','','CN'),(2,'','Verdi','Anna','','','','','','VRDNNA','','','CN');" &
+                "INSERT INTO IntestazioneFattura (Fattura,Nome,Via,N,CAP,Citta,Stato,Piva,CF,Reg,Logo) VALUES (2,'Ottica Prova','Via Dante','3','20100','Milano','Italia','01234567890','01234567890','','');" &
                 "INSERT INTO ContenutoFattura (Fattura,Descrizione,Un,Quantità,PrezzoUni,AliquotaIVA,Sconto,CODICE,Prez3) VALUES (1,'Montatura','pz',1,100,0.22,0,'',100),(2,'Lenti','pz',2,10,0.22,0.5,'',10);",
                 "ToolStripMenuItem4", "DelFattura")
             ScegliDocumento(form)
@@ -234,11 +237,19 @@ Public Class Fatture
             Dim righe As DataGridView = Casella(form, "DataGridView1")
             Assert.AreEqual("Lenti|2|10,00|0,50|23,79", String.Join("|", {3, 1, 4, 7, 8}.Select(Function(c) righe.Rows(0).Cells(c).Value)))
             Assert.AreEqual("23,79", CType(Casella(form, "DataGridView3"), DataGridView).Rows(0).Cells(1).Value)
+            pdf = StampaPdf(Sub() Clic(form, "Button7")) ' ANTEPRIMA, then its Stampa
             Assert.AreEqual(0, messaggi.Count, String.Join(" / ", messaggi))
         Finally
             Esci(principale)
         End Try
         NessunErrore()
+        ' The print: the row, the VAT of 4,29 and the total of 23,79, each with its two decimals.
+        Dim testo As String = pdf.Select(Function(f) TestoPdf(f)).FirstOrDefault(Function(t) t.Contains("Lenti"))
+        Assert.IsNotNull(testo, "PDF")
+        StringAssert.IsMatch("Verdi Anna", testo)
+        StringAssert.IsMatch(" 0,50 +19,50\s", testo)
+        StringAssert.IsMatch(" 4,29 +23,79\s", testo)
+        StringAssert.IsMatch("22% +20,00 +4,29\s", testo)
     End Sub
 
     ' Cancella Fattura with the Plus module bought (its print wraps long descriptions): the preview of
