@@ -89,6 +89,8 @@ Partial Public Class DelPreventivo
 ' Reached on success too. Err.Number is 0 then, so nothing is shown or logged.
 errhand:
         If Err.Number Then
+            If mySqlReader IsNot Nothing AndAlso Not mySqlReader.IsClosed Then mySqlReader.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim file = My.Application.Info.DirectoryPath & "\Error.log"
             Dim ErrMsg As String
@@ -134,7 +136,7 @@ errhand:
     ''' </summary>
     Private Sub RiempicomboIVA(ByVal IDF As Integer)
         ' Opens only if closed, since callers may already hold the connection open. This method
-        ' leaves it open.
+        ' leaves it open, unless the rates cannot be read.
         If objConnection.State = ConnectionState.Closed Then
             objConnection.Open()
         End If
@@ -158,6 +160,7 @@ errhand:
             DataGridView2.Rows(2).Cells(1).Value = FIVA3 & "%"
             DataGridView2.Rows(3).Cells(1).Value = FIVA4 & "%"
             riempiiva(FIVA1, FIVA2, FIVA3, FIVA4)
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
         End Try
     End Sub
 
@@ -383,6 +386,7 @@ errhand:
         If objConnection.State = ConnectionState.Open Then objConnection.Close()
 errhand:
         If Err.Number Then
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim file = My.Application.Info.DirectoryPath & "\Error.log"
             Dim ErrMsg As String
