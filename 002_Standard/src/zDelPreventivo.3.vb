@@ -38,7 +38,9 @@ Partial Public Class zDelPreventivo
         ' With a logo, the header text goes below it in the small font. Without one, the text
         ' starts near the top in the large font.
         If File.Exists(Logo) = True Then
-            e.Graphics.DrawImage(System.Drawing.Image.FromFile(Logo), 40, 10, 200, 100)
+            Dim LogoImg As System.Drawing.Image = System.Drawing.Image.FromFile(Logo)
+            e.Graphics.DrawImage(LogoImg, 40, 10, 200, 100)
+            LogoImg.Dispose()
 
             MyStri = xzz(1).ToString
             e.Graphics.DrawString(MyStri, Piccolo, Brushes.Black, 40, 111)
@@ -182,7 +184,7 @@ Partial Public Class zDelPreventivo
                     ' returns -1 and only the first character is kept.
                     strImpa1 = impON1.ToString.Substring(0, impON1.ToString.IndexOf(",") + 2)
                     If UBound(Split(impON1, ",")) = 1 Then
-                        If strImpa1.LastIndexOf(",") = strImpa1.Length - 2 Then
+                        If impON1.ToString.LastIndexOf(",") = impON1.ToString.Length - 2 Then
                             x = 10 : Ivato = "0"
                         ElseIf strImpa1.LastIndexOf(",") = strImpa1.Length - 1 Then
                             x = 20 : Ivato = "00"
@@ -205,7 +207,7 @@ Partial Public Class zDelPreventivo
 
                     strImpa2 = impON2.ToString.Substring(0, impON2.ToString.IndexOf(",") + 2)
                     If UBound(Split(impON2, ",")) = 1 Then
-                        If strImpa2.LastIndexOf(",") = strImpa2.Length - 2 Then
+                        If impON2.ToString.LastIndexOf(",") = impON2.ToString.Length - 2 Then
                             x = 10 : Ivato = "0"
                         ElseIf strImpa2.LastIndexOf(",") = strImpa2.Length - 1 Then
                             x = 20 : Ivato = "00"
@@ -227,7 +229,7 @@ Partial Public Class zDelPreventivo
                     IVA2 = Math.Round(IVA2, 2, MidpointRounding.AwayFromZero)
                     strString = IVA2.ToString.Substring(0, IVA2.ToString.IndexOf(",") + 2)
                     If UBound(Split(IVA2, ",")) = 1 Then
-                        If strString.LastIndexOf(",") = strString.Length - 2 Then
+                        If IVA2.ToString.LastIndexOf(",") = IVA2.ToString.Length - 2 Then
                             x = 10 : Ivato = "0"
                         ElseIf strString.LastIndexOf(",") = strString.Length - 1 Then
                             x = 20 : Ivato = "00"
@@ -241,7 +243,7 @@ Partial Public Class zDelPreventivo
 
                     strImpa3 = impON3.ToString.Substring(0, impON3.ToString.IndexOf(",") + 2)
                     If UBound(Split(impON3, ",")) = 1 Then
-                        If strImpa3.LastIndexOf(",") = strImpa3.Length - 2 Then
+                        If impON3.ToString.LastIndexOf(",") = impON3.ToString.Length - 2 Then
                             x = 10 : Ivato = "0"
                         ElseIf strImpa3.LastIndexOf(",") = strImpa3.Length - 1 Then
                             x = 20 : Ivato = "00"
@@ -259,7 +261,7 @@ Partial Public Class zDelPreventivo
                     IVA3 = Math.Round(IVA3, 2, MidpointRounding.AwayFromZero)
                     strString = IVA3.ToString.Substring(0, IVA3.ToString.IndexOf(",") + 2)
                     If UBound(Split(IVA3, ",")) = 1 Then
-                        If strString.LastIndexOf(",") = strString.Length - 2 Then
+                        If IVA3.ToString.LastIndexOf(",") = IVA3.ToString.Length - 2 Then
                             x = 10 : Ivato = "0"
                         ElseIf strString.LastIndexOf(",") = strString.Length - 1 Then
                             x = 20 : Ivato = "00"
@@ -273,7 +275,7 @@ Partial Public Class zDelPreventivo
 
                     strImpa4 = impON4.ToString.Substring(0, impON4.ToString.IndexOf(",") + 2)
                     If UBound(Split(strImpa4, ",")) = 1 Then
-                        If strImpa4.LastIndexOf(",") = strImpa4.Length - 2 Then
+                        If impON4.ToString.LastIndexOf(",") = impON4.ToString.Length - 2 Then
                             x = 10 : Ivato = "0"
                         ElseIf strImpa4.LastIndexOf(",") = strImpa4.Length - 1 Then
                             x = 20 : Ivato = "00"
@@ -291,7 +293,7 @@ Partial Public Class zDelPreventivo
                     IVA4 = Math.Round(IVA4, 2, MidpointRounding.AwayFromZero)
                     strString = IVA4.ToString.Substring(0, IVA4.ToString.IndexOf(",") + 2)
                     If UBound(Split(IVA4, ",")) = 1 Then
-                        If strString.LastIndexOf(",") = strString.Length - 2 Then
+                        If IVA4.ToString.LastIndexOf(",") = IVA4.ToString.Length - 2 Then
                             x = 10 : Ivato = "0"
                         ElseIf strString.LastIndexOf(",") = strString.Length - 1 Then
                             x = 20 : Ivato = "00"
@@ -310,7 +312,7 @@ Partial Public Class zDelPreventivo
             Dim strTotaleImpo2 As String
             strTotaleImpo2 = TotaleImpo2.ToString.Substring(0, TotaleImpo2.ToString.IndexOf(",") + 2)
             If UBound(Split(TotaleImpo2, ",")) = 1 Then
-                If strTotaleImpo2.LastIndexOf(",") = strTotaleImpo2.Length - 2 Then
+                If TotaleImpo2.ToString.LastIndexOf(",") = TotaleImpo2.ToString.Length - 2 Then
                     x = 10 : Ivato = "0"
                 ElseIf strTotaleImpo2.LastIndexOf(",") = strTotaleImpo2.Length - 1 Then
                     x = 20 : Ivato = "00"
@@ -327,7 +329,7 @@ Partial Public Class zDelPreventivo
 
             strTotaleImpo1 = TotaleImpo1.ToString.Substring(0, TotaleImpo1.ToString.IndexOf(",") + 2)
             If UBound(Split(TotaleImpo1, ",")) = 1 Then
-                If strTotaleImpo1.LastIndexOf(",") = strTotaleImpo1.Length - 2 Then
+                If TotaleImpo1.ToString.LastIndexOf(",") = TotaleImpo1.ToString.Length - 2 Then
                     x = 10 : Ivato = "0"
                 ElseIf strTotaleImpo1.LastIndexOf(",") = strTotaleImpo1.Length - 1 Then
                     x = 20 : Ivato = "00"
@@ -347,7 +349,7 @@ Partial Public Class zDelPreventivo
 
             strTotaleDare = TotaleDare.ToString.Substring(0, TotaleDare.ToString.IndexOf(",") + 2)
             If UBound(Split(TotaleDare, ",")) = 1 Then
-                If strTotaleDare.LastIndexOf(",") = strTotaleDare.Length - 2 Then
+                If TotaleDare.ToString.LastIndexOf(",") = TotaleDare.ToString.Length - 2 Then
                     x = 10 : Ivato = "0"
                 ElseIf strTotaleDare.LastIndexOf(",") = strTotaleDare.Length - 1 Then
                     x = 20 : Ivato = "00"
@@ -365,7 +367,7 @@ Partial Public Class zDelPreventivo
             Dim strTotaleIva2 As String
             strTotaleIva2 = TotaleIva2.ToString.Substring(0, TotaleIva2.ToString.IndexOf(",") + 2)
             If UBound(Split(TotaleIva2, ",")) = 1 Then
-                If strTotaleIva2.LastIndexOf(",") = strTotaleIva2.Length - 2 Then
+                If TotaleIva2.ToString.LastIndexOf(",") = TotaleIva2.ToString.Length - 2 Then
                     x = 10 : Ivato = "0"
                 ElseIf strTotaleIva2.LastIndexOf(",") = strTotaleIva2.Length - 1 Then
                     x = 20 : Ivato = "00"
@@ -444,8 +446,9 @@ Partial Public Class zDelPreventivo
             NumPagParziale = 1
             NumeroRighe = DataGridView1.Rows.Count
             ' The 0.01 keeps an exact multiple of 20 from adding an empty page. Example: 20 rows
-            ' give Int(1.99) = 1 page, 21 rows give Int(2.04) = 2, and 40 rows give Int(2.99) = 2.
-            NumPagine = Int(1 + (DataGridView1.Rows.Count / 20 - 0.01))
+            ' give Int(1.99) = 1 page, 21 rows give Int(2.04) = 2, and 40 rows give Int(2.99) = 2. An
+            ' empty grid still gets 1 page.
+            NumPagine = Math.Max(1, Int(1 + (DataGridView1.Rows.Count / 20 - 0.01)))
             RIGHEfatte = 0
         Else
             ' PrintPage fires again for the next page. STARTC, ENDC and NumPagParziale carry the
@@ -462,7 +465,15 @@ Partial Public Class zDelPreventivo
 Err900:
         ' The normal path also reaches this label. Err.Number is 0 there, so nothing is shown or
         ' logged.
+        If xzz IsNot Nothing AndAlso Not xzz.IsClosed Then xzz.Close()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
         If Err.Number <> 0 Then
+            STARTC = 0
+            ENDC = 0
+            NumPagParziale = 1
+            NumeroRighe = DataGridView1.Rows.Count
+            NumPagine = Math.Max(1, Int(1 + (DataGridView1.Rows.Count / 20 - 0.01)))
+            RIGHEfatte = 0
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             'Scrive file di Log 
             Dim fileErrore As [String] = Application.StartupPath & "\Error.log"
@@ -470,6 +481,7 @@ Err900:
             ' it does not exist.
             IO.File.AppendAllText(fileErrore, DateTime.Now.Day.ToString() & "/" & DateTime.Now.Month.ToString() & "/" & DateTime.Now.Year.ToString() & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
         End If
+        Verde.Dispose() : Azzurro.Dispose() : Grande.Dispose() : Champion.Dispose() : Customer.Dispose() : Piccolo.Dispose()
 
 
     End Sub
