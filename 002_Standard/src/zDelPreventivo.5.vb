@@ -21,7 +21,7 @@ Partial Public Class zDelPreventivo
         Dim aliquota As Integer
         Dim x As Integer = 0
         Dim miovalore As String
-        miovalore = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value.ToString
+        miovalore = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(6).Value.ToString
         ' x picks the DataGridView2 row for the rate: Esente is 0, 4 is 1, 10 is 2, 20 is 3. Any
         ' other text leaves x and aliquota at 0.
         If miovalore = "Esente" Then
@@ -39,13 +39,13 @@ Partial Public Class zDelPreventivo
         End If
 
         ' These subtractions read CurrentRow, so they must run before RemoveAt. Example: deleting
-        ' a rate 10 row with 50,00 in cell 6 lowers DataGridView2 row 2, column 2 and
+        ' a rate 10 row with 50,00 in cell 7 lowers DataGridView2 row 2, column 2 and
         ' DataGridView3 column 0 by 50,00 each.
-        DataGridView2.Rows(x).Cells(0).Value = DataGridView2.Rows(x).Cells(0).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(4).Value
-        DataGridView2.Rows(x).Cells(2).Value = DataGridView2.Rows(x).Cells(2).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(6).Value
-        DataGridView2.Rows(x).Cells(3).Value = DataGridView2.Rows(x).Cells(3).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value
-        DataGridView3.Rows(0).Cells(0).Value = DataGridView3.Rows(0).Cells(0).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(6).Value
-        DataGridView3.Rows(0).Cells(1).Value = DataGridView3.Rows(0).Cells(1).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value
+        DataGridView2.Rows(x).Cells(0).Value = DataGridView2.Rows(x).Cells(0).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value
+        DataGridView2.Rows(x).Cells(2).Value = DataGridView2.Rows(x).Cells(2).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value
+        DataGridView2.Rows(x).Cells(3).Value = DataGridView2.Rows(x).Cells(3).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(8).Value
+        DataGridView3.Rows(0).Cells(0).Value = DataGridView3.Rows(0).Cells(0).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value
+        DataGridView3.Rows(0).Cells(1).Value = DataGridView3.Rows(0).Cells(1).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(8).Value
         ' Removal comes last because the totals above are taken from the row being removed.
         DataGridView1.Rows.RemoveAt(DataGridView1.CurrentRow.Index)
         ' When the last line goes, the totals are rewritten as "0,00" instead of keeping whatever
@@ -83,11 +83,19 @@ ChiudiWith:
 
     ''' <summary>
     ''' The loop stops at the first line whose cell 6 is "0" and sets ARTIVA to 1 with the extra
-    ''' controls shown. If no line matches, ARTIVA ends as 0. With an empty grid nothing runs and
-    ''' ARTIVA keeps its previous value.
+    ''' controls shown. If no line matches, ARTIVA ends as 0. With an empty grid ARTIVA and the
+    ''' controls are reset as if no line had "0".
     ''' </summary>
     Private Sub controlloartiva()
         Dim i As Integer
+        If DataGridView1.RowCount = 0 Then
+            ARTIVA = 0
+            ComboBox6.Enabled = True
+            ComboBox6.Visible = False
+            TextBox13.Visible = False
+            Label17.Visible = False
+            Label18.Visible = False
+        End If
         For i = 0 To DataGridView1.RowCount - 1
             If (DataGridView1.Rows(i).Cells(6).Value = "0") Then
                 ARTIVA = 1
@@ -214,6 +222,8 @@ ChiudiWith:
 
 ChiudiWith:
         If (Err.Number <> 0) Then
+            If reader IsNot Nothing AndAlso Not reader.IsClosed Then reader.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim myFilepath As String = Application.StartupPath & "\Error.log"
             File.AppendAllText(myFilepath, _
@@ -360,8 +370,8 @@ ChiudiWith:
     End Sub
 
     Private Sub TextBox15_MouseClick(sender As System.Object, e As System.Windows.Forms.MouseEventArgs) Handles TextBox15.MouseClick
-        If Me.TextBox12.Text = "0,00" Then
-            Me.TextBox12.Text = ""
+        If Me.TextBox15.Text = "0,00" Then
+            Me.TextBox15.Text = ""
         End If
     End Sub
 
@@ -372,8 +382,8 @@ ChiudiWith:
     End Sub
 
     Private Sub TextBox16_MouseClick(sender As System.Object, e As System.Windows.Forms.MouseEventArgs) Handles TextBox16.MouseClick
-        If Me.TextBox12.Text = "0,00" Then
-            Me.TextBox12.Text = ""
+        If Me.TextBox16.Text = "0,00" Then
+            Me.TextBox16.Text = ""
         End If
     End Sub
 
@@ -384,8 +394,8 @@ ChiudiWith:
     End Sub
 
     Private Sub TextBox17_MouseClick(sender As System.Object, e As System.Windows.Forms.MouseEventArgs) Handles TextBox17.MouseClick
-        If Me.TextBox12.Text = "0,00" Then
-            Me.TextBox12.Text = ""
+        If Me.TextBox17.Text = "0,00" Then
+            Me.TextBox17.Text = ""
         End If
     End Sub
 
@@ -460,6 +470,8 @@ ChiudiWith:
         End If
 ChiudiWith:
         If (Err.Number <> 0) Then
+            If reader IsNot Nothing AndAlso Not reader.IsClosed Then reader.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim myFilepath As String = Application.StartupPath & "\Error.log"
             File.AppendAllText(myFilepath, _
