@@ -84,6 +84,8 @@ Partial Public Class zDelPreventivo
         End If
 ERR:
         If Err.Number <> 0 Then
+            If dr1 IsNot Nothing AndAlso Not dr1.IsClosed Then dr1.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim ScriviErroriPath As String
             ScriviErroriPath = Application.StartupPath + "\Error.log"
@@ -160,6 +162,7 @@ ERR:
             DataGridView2.Rows(2).Cells(1).Value = FIVA3 & "%"
             DataGridView2.Rows(3).Cells(1).Value = FIVA4 & "%"
             riempiiva(FIVA1, FIVA2, FIVA3, FIVA4)
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
         End Try
 
     End Sub
@@ -387,6 +390,7 @@ ERR:
         End If
 ERR:
         If Err.Number <> 0 Then
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim ScriviErroriPath As String
             ScriviErroriPath = Application.StartupPath + "\Error.log"
