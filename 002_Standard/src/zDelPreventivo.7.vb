@@ -53,9 +53,9 @@ Partial Public Class zDelPreventivo
         Dim conta As Integer
         conta = Reader1(0)
         ' Rows are appended, not replaced, and are filled from index 0. All three grids must be
-        ' empty before this runs, or old rows and totals get mixed in. Add with a count below 1
-        ' raises, so a quote with no items ends in Err_.
-        DataGridView1.Rows.Add(conta)
+        ' empty before this runs, or old rows and totals get mixed in. A quote with no items adds
+        ' no rows.
+        If conta > 0 Then DataGridView1.Rows.Add(conta)
 
         Reader1.Close()
 
@@ -89,9 +89,8 @@ Partial Public Class zDelPreventivo
 
             DataGridView1.Rows(i).Cells(7).Value = Reader2(7)
             PREZZOIMPONIBILE = (((Reader2(4) * Reader2(5)) - Reader2(7)) + (((Reader2(4) * Reader2(5)) - Reader2(7)) * Reader2(6)))
-            ' Int truncates, so a discount below 1, such as 0,50, takes the Else branch. That
-            ' branch subtracts the discount from each unit instead of from the line.
-            If Int(DataGridView1.Rows(i).Cells(7).Value) <> 0 Then
+            ' Only a line with no discount takes the Else branch.
+            If DataGridView1.Rows(i).Cells(7).Value <> 0 Then
                 Dim Prezzoprodottopiunumero As Double
                 Dim Sconto3 As Double
                 Dim totale_imponibile, totale_Iva As Double
@@ -158,6 +157,7 @@ Partial Public Class zDelPreventivo
 Err_:
         ' False converts to 0, so any raised error is reported.
         If Err.Number <> False Then
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Str$(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf _
                  + "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim percorso As String = Application.StartupPath & "\Error.log"
@@ -365,6 +365,7 @@ Err_:
         Exit Sub
 Err_:
         If Err.Number <> False Then
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Str$(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf _
                  + "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim percorso As String = Application.StartupPath & "\Error.log"
