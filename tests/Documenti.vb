@@ -213,6 +213,49 @@ Public Class Documenti
         Vuote(remota, "Preventivi", "ContenutoPreventivo", "ClientePreventivo", "IntestazionePreventivi", "IvaPreventivi", "Table01")
     End Sub
 
+    ' A quote of 2 Montatura at 10,00 and 22% less a discount of 0,50, opened in the form that
+    ' deletes it: the line and the total due come to (20 - 0,50) + 22% = 23,79, and its ANTEPRIMA,
+    ' printed, shows them with the VAT of 4,29, every amount with two decimals.
+    <Test>
+    Public Sub CancellaPreventivoMostraEStampaLoSconto()
+        StampaPreventivo(False)
+    End Sub
+
+    <Test>
+    Public Sub zCancellaPreventivoMostraEStampaLoSconto()
+        StampaPreventivo(True)
+    End Sub
+
+    Private Shared Sub StampaPreventivo(ByVal remota As Boolean)
+        Dim pdf As String() = {}
+        Prova(remota, Sub(principale, messaggi)
+                          Premi(principale, "ToolStripMenuItem42")
+                          Dim nuovo As Form = Modulo(If(remota, "zInsPreventivo", "InsPreventivo"))
+                          Scegli(nuovo, "ComboBox1", 1)
+                          Scegli(nuovo, "ComboBox4", 0)
+                          Scegli(nuovo, "ComboBox2", 0)
+                          Casella(nuovo, "TextBox10").Text = "2"
+                          Casella(nuovo, "TextBox11").Text = "Montatura"
+                          Casella(nuovo, "TextBox12").Text = "10,00"
+                          Dim aliquote As ComboBox = Casella(nuovo, "ComboBox3")
+                          aliquote.SelectedIndex = aliquote.Items.Cast(Of Object).Select(Function(v) v.ToString()).ToList().IndexOf("22")
+                          Casella(nuovo, "TextBox14").Text = "0,50"
+                          Clic(nuovo, "Button5")
+                          Casella(nuovo, "TextBox23").Text = "60"
+                          Clic(nuovo, "Button6")
+                          Premi(principale, "ToolStripMenuItem44")
+                          Dim documento As Form = Carica(If(remota, "zDelPreventivo", "DelPreventivo"))
+                          Assert.AreEqual("23,79", CType(Casella(documento, "DataGridView1"), DataGridView).Rows(0).Cells(8).Value)
+                          Assert.AreEqual("23,79", CType(Casella(documento, "DataGridView3"), DataGridView).Rows(0).Cells(1).Value)
+                          pdf = StampaPdf(Sub() Clic(documento, "Button7")) ' ANTEPRIMA, then its Stampa
+                      End Sub, DialogResult.No)
+        Assert.AreEqual(1, pdf.Length, "PDF")
+        Dim testo As String = TestoPdf(pdf(0))
+        StringAssert.Contains("23,79", testo)
+        StringAssert.Contains("4,29", testo)
+        StringAssert.DoesNotMatch(",\d\d\d", testo)
+    End Sub
+
     <Test>
     Public Sub ListaPreventiviMostraIlDocumento()
         ListaPreventivi(False)
