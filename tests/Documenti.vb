@@ -256,6 +256,19 @@ Public Class Documenti
         StringAssert.DoesNotMatch(",\d\d\d", testo)
     End Sub
 
+    ' On MariaDB, a quote kept with no VAT rates of its own (no IvaPreventivi row) still loads in
+    ' the form that deletes it, and is deleted.
+    <Test>
+    Public Sub zCancellaPreventivoSenzaAliquoteProprie()
+        Prova(True, Sub(principale, messaggi)
+                        Emesso(principale, messaggi, "Preventivo", True)
+                        Leggi(True, "DELETE FROM IvaPreventivi")
+                        Elimina(principale, "ToolStripMenuItem44", "zDelPreventivo", "Rossi Anna")
+                        Assert.AreEqual({"Eliminare il preventivo N°1 dell'anno " & Now.Year & " ?", "Preventivo eliminato"}, messaggi.ToArray())
+                    End Sub)
+        Vuote(True, "Preventivi", "ContenutoPreventivo", "ClientePreventivo")
+    End Sub
+
     <Test>
     Public Sub ListaPreventiviMostraIlDocumento()
         ListaPreventivi(False)
