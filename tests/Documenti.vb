@@ -249,8 +249,9 @@ Public Class Documenti
                           Assert.AreEqual("23,79", CType(Casella(documento, "DataGridView3"), DataGridView).Rows(0).Cells(1).Value)
                           pdf = StampaPdf(Sub() Clic(documento, "Button7")) ' ANTEPRIMA, then its Stampa
                       End Sub, DialogResult.No)
-        Assert.AreEqual(1, pdf.Length, "PDF")
-        Dim testo As String = TestoPdf(pdf(0))
+        ' The printer is the machine's: another program's job may land beside this one.
+        Dim testo As String = pdf.Select(Function(f) TestoPdf(f)).FirstOrDefault(Function(t) t.Contains("Montatura") AndAlso t.Contains("0,50"))
+        Assert.IsNotNull(testo, "PDF")
         StringAssert.Contains("23,79", testo)
         StringAssert.Contains("4,29", testo)
         StringAssert.DoesNotMatch(",\d\d\d", testo)
