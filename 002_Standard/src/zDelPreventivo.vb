@@ -379,6 +379,8 @@ Partial Public Class zDelPreventivo
         End If
 1112:
         If Err.Number <> 0 Then
+            If rec1 IsNot Nothing AndAlso Not rec1.IsClosed Then rec1.Close()
+            If objConnectionbis.State = ConnectionState.Open Then objConnectionbis.Close()
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim pathError As String = Application.StartupPath & "\Error.log"
             File.AppendAllText(pathError, DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & _
