@@ -403,6 +403,9 @@ Err_Handler:
             objConnection.Close()
         End If
 Err_Handler:
+        If (objConnection.State = ConnectionState.Open) Then
+            objConnection.Close()
+        End If
         If Err.Number Then
             Dim errormessage As String = ""
             errormessage = "Unexpected error" & Str$(Err.Number) & " in Form " & Me.Name.ToString() & vbNewLine & "Contattare il Fornitore del Software per segnalare l'errore."
