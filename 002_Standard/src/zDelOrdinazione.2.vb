@@ -137,6 +137,11 @@ Exception1:
 
         End If
 
+        If mySQLreader IsNot Nothing AndAlso Not mySQLreader.IsClosed Then mySQLreader.Close()
+        If mySQLreader2 IsNot Nothing AndAlso Not mySQLreader2.IsClosed Then mySQLreader2.Close()
+        If mySQLreader3 IsNot Nothing AndAlso Not mySQLreader3.IsClosed Then mySQLreader3.Close()
+        If objConnectionbis.State = ConnectionState.Open Then objConnectionbis.Close()
+
     End Sub
 
     Private Sub Button7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button7.Click
