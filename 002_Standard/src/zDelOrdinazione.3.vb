@@ -59,7 +59,9 @@ Partial Public Class zDelOrdinazione
         ' drawn larger at the top of the page.
         If File.Exists(Percorso) Then
 
-            e.Graphics.DrawImage(Image.FromFile(Percorso), 40, 10, 200, 100)
+            Dim logo As Image = Image.FromFile(Percorso)
+            e.Graphics.DrawImage(logo, 40, 10, 200, 100)
+            logo.Dispose()
             Dim testo As String = dr(1).ToString
             e.Graphics.DrawString(testo, font8f, Brushes.Black, 40, 111)
             testo = dr(2).ToString + "   N° " + dr(3).ToString
@@ -255,7 +257,7 @@ Partial Public Class zDelOrdinazione
                     ' "123,4". With no comma, IndexOf returns -1 and only the first character is
                     ' kept. Its length sets the left shift of the amount.
                     If UBound(Split(CStr(Totale40x), ",")) = 1 Then
-                        If TotImpone2.LastIndexOf(",") = TotImpone2.Length - 2 Then
+                        If Totale40x.ToString.LastIndexOf(",") = Totale40x.ToString.Length - 2 Then
                             spazi = 10
                             sc = "0"
                         ElseIf TotImpone2.LastIndexOf(",") = TotImpone2.Length - 1 Then
@@ -282,7 +284,7 @@ Partial Public Class zDelOrdinazione
                     ' FIVA 2 ----------------
                     TotImpone2 = Totale20x.ToString().Substring(0, Totale20x.ToString.IndexOf(",") + 2)
                     If UBound(Split(CStr(Totale20x), ",")) = 1 Then
-                        If TotImpone2.LastIndexOf(",") = TotImpone2.Length - 2 Then
+                        If Totale20x.ToString.LastIndexOf(",") = Totale20x.ToString.Length - 2 Then
                             spazi = 10
                             sc = "0"
                         ElseIf TotImpone2.LastIndexOf(",") = TotImpone2.Length - 1 Then
@@ -308,7 +310,7 @@ Partial Public Class zDelOrdinazione
                     TotIva2 = IvaTotale2.ToString().Substring(0, IvaTotale2.ToString.IndexOf(",") + 2)
 
                     If UBound(Split(CStr(IvaTotale2), ",")) = 1 Then
-                        If TotIva2.LastIndexOf(",") = TotIva2.Length - 2 Then
+                        If IvaTotale2.ToString.LastIndexOf(",") = IvaTotale2.ToString.Length - 2 Then
                             spazi = 10
                             sc = "0"
                         ElseIf TotIva2.LastIndexOf(",") = TotIva2.Length - 1 Then
@@ -327,7 +329,7 @@ Partial Public Class zDelOrdinazione
                     ' FIVA 3 ----------------
                     TotImpone2 = Totale10x.ToString().Substring(0, Totale10x.ToString.IndexOf(",") + 2)
                     If UBound(Split(CStr(Totale10x), ",")) = 1 Then
-                        If TotImpone2.LastIndexOf(",") = TotImpone2.Length - 2 Then
+                        If Totale10x.ToString.LastIndexOf(",") = Totale10x.ToString.Length - 2 Then
                             spazi = 10
                             sc = "0"
                         ElseIf TotImpone2.LastIndexOf(",") = TotImpone2.Length - 1 Then
@@ -350,7 +352,7 @@ Partial Public Class zDelOrdinazione
                     TotIva2 = IvaTotale3.ToString().Substring(0, IvaTotale3.ToString.IndexOf(",") + 2)
 
                     If UBound(Split(CStr(IvaTotale3), ",")) = 1 Then
-                        If TotIva2.LastIndexOf(",") = TotIva2.Length - 2 Then
+                        If IvaTotale3.ToString.LastIndexOf(",") = IvaTotale3.ToString.Length - 2 Then
                             spazi = 10
                             sc = "0"
                         ElseIf TotIva2.LastIndexOf(",") = TotIva2.Length - 1 Then
@@ -369,7 +371,7 @@ Partial Public Class zDelOrdinazione
                     ' FIVA 4 ----------------
                     TotImpone2 = Totale4x.ToString().Substring(0, Totale4x.ToString.IndexOf(",") + 2)
                     If UBound(Split(TotImpone2, ",")) = 1 Then
-                        If TotImpone2.LastIndexOf(",") = TotImpone2.Length - 2 Then
+                        If Totale4x.ToString.LastIndexOf(",") = Totale4x.ToString.Length - 2 Then
                             spazi = 10
                             sc = "0"
                         ElseIf TotImpone2.LastIndexOf(",") = TotImpone2.Length - 1 Then
@@ -392,7 +394,7 @@ Partial Public Class zDelOrdinazione
                     TotIva2 = IvaTotale4.ToString().Substring(0, IvaTotale4.ToString.IndexOf(",") + 2)
 
                     If UBound(Split(CStr(IvaTotale4), ",")) = 1 Then
-                        If TotIva2.LastIndexOf(",") = TotIva2.Length - 2 Then
+                        If IvaTotale4.ToString.LastIndexOf(",") = IvaTotale4.ToString.Length - 2 Then
                             spazi = 10
                             sc = "0"
                         ElseIf TotIva2.LastIndexOf(",") = TotIva2.Length - 1 Then
@@ -421,7 +423,7 @@ Partial Public Class zDelOrdinazione
             TotIva2 = ivatotale.ToString().Substring(0, ivatotale.ToString.IndexOf(",") + 2)
 
             If UBound(Split(ivatotale, ",")) = 1 Then
-                If TotIva2.LastIndexOf(",") = TotIva2.Length - 2 Then
+                If ivatotale.ToString.LastIndexOf(",") = ivatotale.ToString.Length - 2 Then
                     spazi = 10
                     sc = "0"
                 ElseIf TotIva2.LastIndexOf(",") = TotIva2.Length - 1 Then
@@ -444,7 +446,7 @@ Partial Public Class zDelOrdinazione
             TotImpone = TotaleIva.ToString().Substring(0, TotaleIva.ToString.IndexOf(",") + 2)
 
             If UBound(Split(TotaleIva, ",")) = 1 Then
-                If TotImpone.LastIndexOf(",") = TotImpone.Length - 2 Then
+                If TotaleIva.ToString.LastIndexOf(",") = TotaleIva.ToString.Length - 2 Then
                     spazi = 10
                     sc = "0"
                 ElseIf TotImpone.LastIndexOf(",") = TotImpone.Length - 1 Then
@@ -464,10 +466,10 @@ Partial Public Class zDelOrdinazione
             ' box throws, which jumps to L0. Example: 122 - 22 + 5 + 0 + 0 = 105.
             ImportoTotale = (TotaleIva - ivatotale) + CDbl(TextBox15.Text) * 1 + CDbl(TextBox16.Text) * 1 + CDbl(TextBox17.Text) * 1
 
-            Testo2 = ImportoTotale.ToString().Substring(0, Testo2.ToString.IndexOf(",") + 2)
+            Testo2 = ImportoTotale.ToString().Substring(0, ImportoTotale.ToString.IndexOf(",") + 2)
 
             If UBound(Split(ImportoTotale, ",")) = 1 Then
-                If Testo2.LastIndexOf(",") = Testo2.Length - 2 Then
+                If ImportoTotale.ToString.LastIndexOf(",") = ImportoTotale.ToString.Length - 2 Then
                     spazi = 10
                     sc = "0"
                 ElseIf Testo2.LastIndexOf(",") = Testo2.Length - 1 Then
@@ -496,7 +498,7 @@ Partial Public Class zDelOrdinazione
             If UBound(Split(Imponibile, ",")) = 1 Then
 
 
-                If ImportoTotaleAlt.LastIndexOf(",") = ImportoTotaleAlt.Length - 2 Then
+                If Imponibile.ToString.LastIndexOf(",") = Imponibile.ToString.Length - 2 Then
                     spazi = 10
                     sc = "0"
                 ElseIf ImportoTotaleAlt.LastIndexOf(",") = ImportoTotaleAlt.Length - 1 Then
@@ -607,6 +609,8 @@ Partial Public Class zDelOrdinazione
 L0:
 
         If Err.Number <> 0 Then
+            If dr IsNot Nothing AndAlso Not dr.IsClosed Then dr.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
 
             MsgBox("Unexpected error" + Err.Number.ToString + " in Form " + Me.Name.ToString + ControlChars.CrLf + "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim sFilePath As String
