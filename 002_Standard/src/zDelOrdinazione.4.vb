@@ -222,7 +222,7 @@ ErrorHandler:
 
         ' Button5 is enabled only when every line field is filled and the net price is not above
         ' quantity × unit price. Example: 2 × 10,00 allows a net price up to 20,00.
-        If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And PrezzoNetto <= ImportoTot Then
+        If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And IsNumeric(TextBox10.Text) And IsNumeric(TextBox12.Text) And IsNumeric(TextBox14.Text) And PrezzoNetto <= ImportoTot Then
             Button5.Enabled = True
         Else
             Button5.Enabled = False
@@ -234,7 +234,7 @@ ErrorHandler:
         Dim PrezzoNetto As Double = (TextBox14.Text * 1)
         Dim ImportoTot As Double = (TextBox12.Text * 1) * TextBox10.Text
 
-        If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And PrezzoNetto <= ImportoTot Then
+        If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And IsNumeric(TextBox10.Text) And IsNumeric(TextBox12.Text) And IsNumeric(TextBox14.Text) And PrezzoNetto <= ImportoTot Then
             Button5.Enabled = True
         Else
             Button5.Enabled = False
@@ -276,7 +276,7 @@ ErrorHandler:
             PrezzoNetto = TextBox14.Text
         End If
         Dim ImportoTot As Double = (TextBox12.Text * 1) * TextBox10.Text
-        If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And PrezzoNetto <= ImportoTot Then
+        If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And IsNumeric(TextBox10.Text) And IsNumeric(TextBox12.Text) And IsNumeric(TextBox14.Text) And PrezzoNetto <= ImportoTot Then
             Button5.Enabled = True
         Else
             Button5.Enabled = False
@@ -313,7 +313,7 @@ ErrorHandler:
         On Error Resume Next
         Dim PrezzoNetto As Double = (TextBox14.Text * 1)
         Dim ImportoTot As Double = (TextBox12.Text * 1) * TextBox10.Text
-        If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And PrezzoNetto <= ImportoTot Then
+        If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And IsNumeric(TextBox10.Text) And IsNumeric(TextBox12.Text) And IsNumeric(TextBox14.Text) And PrezzoNetto <= ImportoTot Then
             Button5.Enabled = True
         Else
             Button5.Enabled = False
@@ -322,11 +322,9 @@ ErrorHandler:
 
     Private Sub ComboBox2_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox2.SelectedIndexChanged
         On Error Resume Next
-        ' Here the net price is compared with the unit price alone, not with quantity × unit price
-        ' as in the text box handlers.
         Dim PrezzoNetto As Double = TextBox14.Text
-        Dim ImportoTot As Double = TextBox12.Text
-        If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And PrezzoNetto <= ImportoTot Then
+        Dim ImportoTot As Double = (TextBox12.Text * 1) * TextBox10.Text
+        If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And IsNumeric(TextBox10.Text) And IsNumeric(TextBox12.Text) And IsNumeric(TextBox14.Text) And PrezzoNetto <= ImportoTot Then
             Button5.Enabled = True
         Else
             Button5.Enabled = False
@@ -336,8 +334,8 @@ ErrorHandler:
     Private Sub ComboBox3_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox3.SelectedIndexChanged
         On Error Resume Next
         Dim PrezzoNetto As Double = TextBox14.Text
-        Dim ImportoTot As Double = TextBox12.Text
-        If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And PrezzoNetto <= ImportoTot Then
+        Dim ImportoTot As Double = (TextBox12.Text * 1) * TextBox10.Text
+        If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And IsNumeric(TextBox10.Text) And IsNumeric(TextBox12.Text) And IsNumeric(TextBox14.Text) And PrezzoNetto <= ImportoTot Then
             Button5.Enabled = True
         Else
             Button5.Enabled = False
@@ -367,8 +365,9 @@ ErrorHandler:
             Button6.Enabled = False
         End If
 
+        Dim righe As Integer = DataGridView1.Rows.Count
         inserisciriga()
-        aggiornatotali()
+        If DataGridView1.Rows.Count > righe Then aggiornatotali()
     End Sub
 
     Private Sub aggiornatotali()
@@ -409,7 +408,8 @@ ErrorHandler:
 
         ' The new row is added first. Every later write targets the last row, so nothing else may
         ' add rows to DataGridView1 while this method runs.
-        DataGridView1.Rows.Add(1)
+        Dim nuovaRiga As Integer = -1
+        nuovaRiga = DataGridView1.Rows.Add(1)
         Dim divisa() As String = Split(TextBox12.Text, ",")
         Dim UBD As Integer
         Dim VirgolaZero
@@ -465,6 +465,7 @@ ErrorHandler:
         Exit Sub
 ErrorHandler:
         If Err.Number <> 0 Then
+            If nuovaRiga >= 0 Then DataGridView1.Rows.RemoveAt(nuovaRiga)
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf & _
                    "Contattare il Fornitore del Software per segnalare l'errore.")
 
