@@ -14,9 +14,9 @@ Partial Public Class zDelOrdinazione
                 Dim IVA As Integer
                 Dim INDI As Integer = 0
                 Dim TY As Integer
-                ' Column 5 holds the VAT rate text. Esente, 4, 10 and 20 map to DataGridView2 rows
+                ' Column 6 holds the VAT rate text. Esente, 4, 10 and 20 map to DataGridView2 rows
                 ' 0 to 3. Any other text leaves INDI at 0, so the amounts come off the Esente row.
-                Dim SS As String = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value.ToString
+                Dim SS As String = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(6).Value.ToString
                 If SS = "Esente" Then
                     INDI = 0
                     IVA = 0
@@ -32,15 +32,15 @@ Partial Public Class zDelOrdinazione
                 End If
 
                 ' The current row is read here, before RemoveAt below, because removing it moves
-                ' CurrentRow to another line. Column 4 comes off the rate row's column 0. Columns
-                ' 6 and 7 come off both that rate row and the grand totals in DataGridView3.
-                ' Example: rate row 2 shows 100,00 and the line holds 40,00 in column 4, so the
+                ' CurrentRow to another line. Column 5 comes off the rate row's column 0. Columns
+                ' 7 and 8 come off both that rate row and the grand totals in DataGridView3.
+                ' Example: rate row 2 shows 100,00 and the line holds 40,00 in column 5, so the
                 ' row drops to 60.
-                DataGridView2.Rows(INDI).Cells(0).Value = DataGridView2.Rows(INDI).Cells(0).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(4).Value
-                DataGridView2.Rows(INDI).Cells(2).Value = DataGridView2.Rows(INDI).Cells(2).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(6).Value
-                DataGridView2.Rows(INDI).Cells(3).Value = DataGridView2.Rows(INDI).Cells(3).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value
-                DataGridView3.Rows(0).Cells(0).Value = DataGridView3.Rows(0).Cells(0).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(6).Value
-                DataGridView3.Rows(0).Cells(1).Value = DataGridView3.Rows(0).Cells(1).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value
+                DataGridView2.Rows(INDI).Cells(0).Value = DataGridView2.Rows(INDI).Cells(0).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value
+                DataGridView2.Rows(INDI).Cells(2).Value = DataGridView2.Rows(INDI).Cells(2).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value
+                DataGridView2.Rows(INDI).Cells(3).Value = DataGridView2.Rows(INDI).Cells(3).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(8).Value
+                DataGridView3.Rows(0).Cells(0).Value = DataGridView3.Rows(0).Cells(0).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value
+                DataGridView3.Rows(0).Cells(1).Value = DataGridView3.Rows(0).Cells(1).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(8).Value
 
                 DataGridView1.Rows.RemoveAt(DataGridView1.CurrentRow.Index)
 
@@ -192,6 +192,8 @@ PROC_ERR:
 
 PROC_ERR:
         If Err.Number <> 0 Then
+            If objReader IsNot Nothing Then objReader.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Str$(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim filePath As String = Application.StartupPath & "\Error.log"
             System.IO.File.AppendAllText(filePath, DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - " & "Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description + vbCrLf)
@@ -328,8 +330,8 @@ PROC_ERR:
         End If
     End Sub
     Private Sub TextBox15_MouseClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBox15.MouseClick
-        If TextBox12.Text = "0,00" Then
-            TextBox12.Text = ""
+        If TextBox15.Text = "0,00" Then
+            TextBox15.Text = ""
         End If
     End Sub
 
@@ -340,8 +342,8 @@ PROC_ERR:
         End If
     End Sub
     Private Sub TextBox16_MouseClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBox16.MouseClick
-        If TextBox12.Text = "0,00" Then
-            TextBox12.Text = ""
+        If TextBox16.Text = "0,00" Then
+            TextBox16.Text = ""
         End If
     End Sub
 
@@ -352,8 +354,8 @@ PROC_ERR:
         End If
     End Sub
     Private Sub TextBox17_MouseClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBox17.MouseClick
-        If TextBox12.Text = "0,00" Then
-            TextBox12.Text = ""
+        If TextBox17.Text = "0,00" Then
+            TextBox17.Text = ""
         End If
     End Sub
     Private Sub ComboBox1_KeyPress1(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles ComboBox1.KeyPress
@@ -369,7 +371,7 @@ PROC_ERR:
             ComboBox7.Enabled = False
             ComboBox7.Text = ""
             cancellafattura()
-        ElseIf ComboBox1.Text = "Nessun ordinazione emesso" Then
+        ElseIf ComboBox1.Text = "Nessuna ordinazione emessa" Then
             ComboBox9.Enabled = False
             ComboBox7.Enabled = False
             ComboBox8.Enabled = False
