@@ -80,9 +80,8 @@ Partial Public Class zDelOrdinazione
             'Lordoiva senza sconto cliente con sconto indicato nel contenuto
             lordoiva = (ds.Item(4) * ds.Item(5)) - ds.Item(7) + (((ds.Item(4) * ds.Item(5)) - ds.Item(7)) * ds.Item(6))
             Dim piva As Integer
-            ' Only the integer part of the line discount is tested, so a discount below 1 takes
-            ' the Else branch.
-            If Int(DataGridView1.Rows(i).Cells(7).Value) <> 0 Then
+            ' Only a line with no discount takes the Else branch.
+            If CDbl(DataGridView1.Rows(i).Cells(7).Value) <> 0 Then
                 'Calcolo il netto iva senza sconto cliente
                 Dim uni As Double
                 Dim totsconti As Double
@@ -166,6 +165,7 @@ L0:
         ' The normal path also falls through to L0 with Err.Number 0, so nothing is shown or
         ' logged then.
         If Err.Number <> 0 Then
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             'Apertura file di LOG
             Dim logPath As String = Application.StartupPath & "\Error.log"
@@ -357,6 +357,8 @@ prossimo:
 
 L0:
         If Err.Number <> 0 Then
+            If r IsNot Nothing AndAlso Not r.IsClosed Then r.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             'Apertura file di LOG
             Dim logPath As String = Application.StartupPath & "\Error.log"
