@@ -99,6 +99,7 @@ espandi:
         Exit Sub
 
 espandi:
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
         If Not Err().Number = 0 Then
             MsgBox("Unexpected error" & Str(Err().Number) & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             File.AppendAllText(Application.StartupPath & "\Error.log", Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - " & "Error Number: " & Err().Number & " Line:" & Err().Erl & " in Form " & Me.Name.ToString & " - " & "Descrizione Tecnica: " & Err().Description & vbCrLf)
@@ -193,8 +194,9 @@ espandi:
         End If
         ' Order matters: aggiornatotali reads the last grid row, so the row must be inserted
         ' first.
+        Dim righe As Integer = DataGridView1.Rows.Count
         inserisciriga()
-        aggiornatotali()
+        If DataGridView1.Rows.Count > righe Then aggiornatotali()
     End Sub
     Private Sub aggiornatotali()
 
@@ -229,6 +231,7 @@ espandi:
     End Sub
     Private Sub inserisciriga()
 
+        Dim righe As Integer = DataGridView1.Rows.Count
         On Error GoTo nuevo
         ' The row is added first, so every Rows.Count - 1 below addresses this new row.
         DataGridView1.Rows.Add(1)
@@ -288,6 +291,7 @@ espandi:
         Exit Sub
 
 nuevo:
+        If DataGridView1.Rows.Count > righe Then DataGridView1.Rows.RemoveAt(DataGridView1.Rows.Count - 1)
         If Not Err().Number = 0 Then
             MsgBox("Unexpected error" & Str(Err().Number) & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             File.AppendAllText(Application.StartupPath & "\Error.log", Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - " & "Error Number: " & Err().Number & " Line:" & Err().Erl & " in Form " & Me.Name.ToString & " - " & "Descrizione Tecnica: " & Err().Description & vbCrLf)
