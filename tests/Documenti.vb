@@ -356,6 +356,72 @@ Public Class Documenti
     End Sub
 
     <Test>
+    Public Sub CancellaOrdinazioneStampaICentesimiETogliUnaRigaDalTotale()
+        CancellaOrdinazioneStampa(False)
+    End Sub
+
+    <Test>
+    Public Sub zCancellaOrdinazioneStampaICentesimiETogliUnaRigaDalTotale()
+        CancellaOrdinazioneStampa(True)
+    End Sub
+
+    ' An order to supplier Bianchi of 1 Lenti at 12,35 and 22% and 1 Astuccio at 5,00 and 4%, opened
+    ' in Cancella ordinazione: its preview, printed, shows each amount with two decimals (taxable
+    ' 12,35 and 17,35, VAT 2,72 and 2,92); the Astuccio row taken off with the right button (the
+    ' question answered Yes) takes its 5,20 off the order's total, 20,27, and nothing off its
+    ' discounts.
+    Private Shared Sub CancellaOrdinazioneStampa(ByVal remota As Boolean)
+        Prova(remota, Sub(principale, messaggi)
+                          Premi(principale, "NuovaOrdinazioneToolStripMenuItem")
+                          Dim nuova As Form = Modulo(If(remota, "zInsOrdinazione", "InsOrdinazione"))
+                          Scegli(nuova, "ComboBox1", 1)
+                          Scegli(nuova, "ComboBox4", 0)
+                          Riga(nuova, "1", "Lenti", "12,35", "22")
+                          Riga(nuova, "1", "Astuccio", "5,00", "4")
+                          Clic(nuova, "Button6")
+                          Premi(principale, "ToolStripMenuItem59")
+                          Dim ordine As Form = Carica(If(remota, "zDelOrdinazione", "DelOrdinazione"))
+                          Dim testo As String = StampaPdf(Sub() Clic(ordine, "Button7")).Select(AddressOf TestoPdf).Single(Function(t) t.Contains("12,35"))
+                          For Each importo As String In {"12,35", "17,35", "2,72", "2,92"}
+                              StringAssert.IsMatch("(^|\s)" & importo & "(\s|$)", testo, importo)
+                          Next
+                          Dim righe As DataGridView = Casella(ordine, "DataGridView1")
+                          Dim totali As DataGridView = Casella(ordine, "DataGridView3")
+                          Assert.AreEqual(20.27, CDbl(totali.Rows(0).Cells(1).Value), 0.001)
+                          TogliRiga(righe, 1, messaggi)
+                          Assert.AreEqual(1, righe.RowCount)
+                          Assert.AreEqual(15.07, CDbl(totali.Rows(0).Cells(1).Value), 0.001)
+                          Assert.AreEqual(0, CDbl(totali.Rows(0).Cells(0).Value), 0.001)
+                      End Sub)
+    End Sub
+
+    ' The row riga of the order's grid taken off as its user takes it off: picked, pressed with the
+    ' right button, and the question that begins "Eliminare la riga selezionata?" (it ends with the
+    ' row's code, so the answers of Accedi would take it for a notice) answered Yes here meanwhile.
+    Private Shared Sub TogliRiga(ByVal griglia As DataGridView, ByVal riga As Integer, ByVal messaggi As List(Of String))
+        Dim risposte As Windows.Forms.Timer = GetType(Programma).GetField("Risponditore", Reflection.BindingFlags.Static Or Reflection.BindingFlags.NonPublic).GetValue(Nothing)
+        Dim timer As New Windows.Forms.Timer With {.Interval = 50}
+        AddHandler timer.Tick, Sub()
+                                   For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                                       If f.GetType().Name = "MessageBoxForm" AndAlso f.Visible Then
+                                           Dim domanda As String = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(f)
+                                           messaggi.Add(domanda)
+                                           f.DialogResult = If(domanda.StartsWith("Eliminare la riga selezionata?"), DialogResult.Yes, DialogResult.OK)
+                                       End If
+                                   Next
+                               End Sub
+        risposte.Stop()
+        timer.Start()
+        Try
+            griglia.CurrentCell = griglia.Rows(riga).Cells(0)
+            Solleva(griglia, "OnMouseDown", New MouseEventArgs(MouseButtons.Right, 1, 10, 10, 0))
+        Finally
+            timer.Stop()
+            risposte.Start()
+        End Try
+    End Sub
+
+    <Test>
     Public Sub ListaOrdinazioniMostraLOrdineELoInviaPerMail()
         ListaOrdinazioni(False)
     End Sub
