@@ -249,6 +249,7 @@ myerror:
 ' is shown or logged.
 myerror:
         If Err.Number <> Nothing Then
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim FILELOG As String = (Application.StartupPath & "\Error.log")
             ' Erl is 0 unless the failing statement carries a line number. Minutes are not
@@ -315,8 +316,8 @@ myerror:
             End If
             DataGridView1.Rows(i).Cells(7).Value = myreader(7)
             PFIeuro = ((((myreader(4) * (myreader(5)) - myreader(7))) + (((((myreader(4) * (myreader(5)) - myreader(7))) * (myreader(6))))))) 'ScoPFff i esimo
-            ' Int truncates, so a discount below 1, such as 0.50, takes the Else branch.
-            If Int(DataGridView1.Rows(i).Cells(7).Value) <> 0 Then
+            ' Only a line with no discount takes the Else branch.
+            If CDbl(DataGridView1.Rows(i).Cells(7).Value) <> 0 Then
                 Dim IMPono, IMPsco, PFF2 As Double
 
                 Dim IVA As Integer
@@ -380,6 +381,7 @@ myerror:
         End If
 myerror:
         If Err.Number <> Nothing Then
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim FILELOG As String = (Application.StartupPath & "\Error.log")
             File.AppendAllText(FILELOG, DateTime.Now.Day.ToString + "/" + DateTime.Now.Month.ToString + "/" + DateTime.Now.Year.ToString + " Ora:" + CStr(DateTime.Now.Hour) + ":" + CStr(DateTime.Now.Minute) + " - Error Number: " + CStr(Err.Number) + " Line:" + CStr(Err.Erl) + " in Form " + Me.Name.ToString + " - Descrizione Tecnica: " + Err.Description + vbCrLf)
