@@ -385,6 +385,7 @@ errorHandler:
 
 errorHandler:
         If Err.Number <> 0 Then
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & Chr(13) & Chr(10) & "Contattare il Fornitore del Software per segnalare l'errore.")
 
             Dim FILE_NAME As String = Application.StartupPath & "\Error.log"
