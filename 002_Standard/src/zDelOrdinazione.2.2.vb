@@ -16,7 +16,7 @@ Partial Public Class zDelOrdinazione
                     Dim valIva As Integer
                     Dim intComp As Integer = 0
                     Dim strIva As String
-                    strIva = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value.ToString
+                    strIva = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(6).Value.ToString
                     ' DataGridView2 rows must stay in the order Esente, 4, 10, 20, because intComp
                     ' picks the rate row by position. Any other text leaves intComp at 0, so row 0
                     ' is the one reduced.
@@ -37,17 +37,17 @@ Partial Public Class zDelOrdinazione
                     ' Every subtraction reads CurrentRow, so it must run before RemoveAt. After
                     ' removal CurrentRow points at a different line.
                     DataGridView2.Rows(intComp).Cells(0).Value = DataGridView2.Rows(intComp).Cells(0).Value _
-                                        - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(4).Value
+                                        - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value
                     DataGridView2.Rows(intComp).Cells(2).Value = DataGridView2.Rows(intComp).Cells(2).Value _
-                                        - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(6).Value
-                    DataGridView2.Rows(intComp).Cells(3).Value = DataGridView2.Rows(intComp).Cells(3).Value _
                                         - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value
-                    ' DataGridView3 row 0 holds the grand totals and takes the same cells 6 and 7
+                    DataGridView2.Rows(intComp).Cells(3).Value = DataGridView2.Rows(intComp).Cells(3).Value _
+                                        - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(8).Value
+                    ' DataGridView3 row 0 holds the grand totals and takes the same cells 7 and 8
                     ' that go into columns 2 and 3 of the rate row.
                     DataGridView3.Rows(0).Cells(0).Value = DataGridView3.Rows(0).Cells(0).Value _
-                                        - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(6).Value
-                    DataGridView3.Rows(0).Cells(1).Value = DataGridView3.Rows(0).Cells(1).Value _
                                         - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value
+                    DataGridView3.Rows(0).Cells(1).Value = DataGridView3.Rows(0).Cells(1).Value _
+                                        - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(8).Value
                     ' Any error before this point leaves the totals already reduced while the line
                     ' is still in the grid.
                     DataGridView1.Rows.RemoveAt(DataGridView1.CurrentRow.Index)
@@ -216,6 +216,7 @@ sqlerror:
         Exit Sub
 sqlerror:
         If Err.Number <> 0 Then
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             Dim NomeFile As String
             Dim appoggio As String
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
