@@ -302,7 +302,7 @@ Partial Public Class FatturePAFast
                     ' and shift from where the comma sits in it.
                     StrIva1 = Impo1.ToString.Substring(0, Impo1.ToString.IndexOf(",") + 2)
                     If UBound(Split(Impo1, ",")) = 1 Then
-                        If StrIva1.LastIndexOf(",") = StrIva1.Length - 2 Then
+                        If Impo1.ToString.LastIndexOf(",") = Impo1.ToString.Length - 2 Then
                             spostamento = 10
                             TipoChar = "0"
                         ElseIf StrIva1.LastIndexOf(",") = StrIva1.Length - 1 Then
@@ -327,7 +327,7 @@ Partial Public Class FatturePAFast
                     Iva1 = Math.Round(Iva1, 2, MidpointRounding.AwayFromZero)
                     StrIva1 = Iva1.ToString.Substring(0, Iva1.ToString.IndexOf(",") + 2)
                     If UBound(Split(Iva1, ",")) = 1 Then
-                        If StrIva1.LastIndexOf(",") = StrIva1.Length - 2 Then
+                        If Iva1.ToString.LastIndexOf(",") = Iva1.ToString.Length - 2 Then
                             spostamento = 10
                             TipoChar = "0"
                         ElseIf StrIva1.LastIndexOf(",") = StrIva1.Length - 1 Then
@@ -343,7 +343,7 @@ Partial Public Class FatturePAFast
                     e.Graphics.DrawString(Iva1 & TipoChar, ArialNormale10a, System.Drawing.Brushes.Black, 300 - (Int(Iva1.ToString.Length) * 5) + spostamento, 873)
                     StrIva2 = Impo2.ToString.Substring(0, Impo2.ToString.IndexOf(",") + 2)
                     If UBound(Split(Impo2, ",")) = 1 Then
-                        If StrIva2.LastIndexOf(",") = StrIva2.Length - 2 Then
+                        If Impo2.ToString.LastIndexOf(",") = Impo2.ToString.Length - 2 Then
                             spostamento = 10
                             TipoChar = "0"
                         ElseIf StrIva2.LastIndexOf(",") = StrIva2.Length - 1 Then
@@ -363,7 +363,7 @@ Partial Public Class FatturePAFast
                     Iva2 = Math.Round(Iva2, 2, MidpointRounding.AwayFromZero)
                     StrIva2 = Iva2.ToString.Substring(0, Iva2.ToString.IndexOf(",") + 2)
                     If UBound(Split(Iva2, ",")) = 1 Then
-                        If StrIva2.LastIndexOf(",") = StrIva2.Length - 2 Then
+                        If Iva2.ToString.LastIndexOf(",") = Iva2.ToString.Length - 2 Then
                             spostamento = 10
                             TipoChar = "0"
                         ElseIf StrIva2.LastIndexOf(",") = StrIva2.Length - 1 Then
@@ -379,7 +379,7 @@ Partial Public Class FatturePAFast
                     e.Graphics.DrawString(Iva2 & TipoChar, ArialNormale10a, System.Drawing.Brushes.Black, 300 - (Int(StrIva2.ToString.Length) * 5) + spostamento, 895)
                     StrIva3 = Impo3.ToString.Substring(0, Impo3.ToString.IndexOf(",") + 2)
                     If UBound(Split(Impo3, ",")) = 1 Then
-                        If StrIva3.LastIndexOf(",") = StrIva3.Length - 2 Then
+                        If Impo3.ToString.LastIndexOf(",") = Impo3.ToString.Length - 2 Then
                             spostamento = 10
                             TipoChar = "0"
                         ElseIf StrIva3.LastIndexOf(",") = StrIva3.Length - 1 Then
@@ -399,7 +399,7 @@ Partial Public Class FatturePAFast
                     Iva3 = Math.Round(Iva3, 2, MidpointRounding.AwayFromZero)
                     StrIva3 = Iva3.ToString.Substring(0, Iva3.ToString.IndexOf(",") + 2)
                     If UBound(Split(Iva3, ",")) = 1 Then
-                        If StrIva3.LastIndexOf(",") = StrIva3.Length - 2 Then
+                        If Iva3.ToString.LastIndexOf(",") = Iva3.ToString.Length - 2 Then
                             spostamento = 10
                             TipoChar = "0"
                         ElseIf StrIva3.LastIndexOf(",") = StrIva3.Length - 1 Then
@@ -415,7 +415,7 @@ Partial Public Class FatturePAFast
                     e.Graphics.DrawString(Iva3 & TipoChar, ArialNormale10a, System.Drawing.Brushes.Black, 300 - (Int(StrIva3.ToString.Length) * 5) + spostamento, 917)
                     StrIva4 = Impo4.ToString.Substring(0, Impo4.ToString.IndexOf(",") + 2)
                     If UBound(Split(StrIva4, ",")) = 1 Then
-                        If StrIva4.LastIndexOf(",") = StrIva4.Length - 2 Then
+                        If Impo4.ToString.LastIndexOf(",") = Impo4.ToString.Length - 2 Then
                             spostamento = 10
                             TipoChar = "0"
                         ElseIf StrIva4.LastIndexOf(",") = StrIva4.Length - 1 Then
@@ -435,7 +435,7 @@ Partial Public Class FatturePAFast
                     Iva4 = Math.Round(Iva4, 2, MidpointRounding.AwayFromZero)
                     StrIva4 = Iva4.ToString.Substring(0, Iva4.ToString.IndexOf(",") + 2)
                     If UBound(Split(Iva4, ",")) = 1 Then
-                        If StrIva4.LastIndexOf(",") = StrIva4.Length - 2 Then
+                        If Iva4.ToString.LastIndexOf(",") = Iva4.ToString.Length - 2 Then
                             spostamento = 10
                             TipoChar = "0"
                         ElseIf StrIva4.LastIndexOf(",") = StrIva4.Length - 1 Then
@@ -456,7 +456,7 @@ Partial Public Class FatturePAFast
             TotImponibile = IMPSC1 + IMPSC2 + IMPSC3 + IMPSC4
             TotImponibileSempliceStr = TotImponibile.ToString.Substring(0, TotImponibile.ToString.IndexOf(",") + 2)
             If UBound(Split(TotImponibile, ",")) = 1 Then
-                If TotImponibileSempliceStr.LastIndexOf(",") = TotImponibileSempliceStr.Length - 2 Then
+                If TotImponibile.ToString.LastIndexOf(",") = TotImponibile.ToString.Length - 2 Then
                     spostamento = 10
                     TipoChar = "0"
                 ElseIf TotImponibileSempliceStr.LastIndexOf(",") = TotImponibileSempliceStr.Length - 1 Then
@@ -475,7 +475,7 @@ Partial Public Class FatturePAFast
             TotImponibileDefinitivo = Impo1 + Impo2 + Impo3 + Impo4
             TotImpoDefSemplificato = TotImponibileDefinitivo.ToString.Substring(0, TotImponibileDefinitivo.ToString.IndexOf(",") + 2)
             If UBound(Split(TotImponibileDefinitivo, ",")) = 1 Then
-                If TotImpoDefSemplificato.LastIndexOf(",") = TotImpoDefSemplificato.Length - 2 Then
+                If TotImponibileDefinitivo.ToString.LastIndexOf(",") = TotImponibileDefinitivo.ToString.Length - 2 Then
                     spostamento = 10
                     TipoChar = "0"
                 ElseIf TotImpoDefSemplificato.LastIndexOf(",") = TotImpoDefSemplificato.Length - 1 Then
@@ -491,9 +491,9 @@ Partial Public Class FatturePAFast
             e.Graphics.DrawString(TotImponibileDefinitivo & TipoChar, ArialNormale10a, System.Drawing.Brushes.Black, 90 - (Int(TotImpoDefSemplificato.ToString.Length) * 5) + spostamento, 807)
             ' The value printed at x 700 on the 807 row is the cell 5 sum minus the cell 7 sum.
             TotImposta = TotImponibileDefinitivo - TotImponibile
-            TOTALEIMPOSTE = TotImposta.ToString.Substring(0, TOTALEIMPOSTE.ToString.IndexOf(",") + 2)
+            TOTALEIMPOSTE = TotImposta.ToString.Substring(0, TotImposta.ToString.IndexOf(",") + 2)
             If UBound(Split(TotImposta, ",")) = 1 Then
-                If TOTALEIMPOSTE.LastIndexOf(",") = TOTALEIMPOSTE.Length - 2 Then
+                If TotImposta.ToString.LastIndexOf(",") = TotImposta.ToString.Length - 2 Then
                     spostamento = 10
                     TipoChar = "0"
                 ElseIf TOTALEIMPOSTE.LastIndexOf(",") = TOTALEIMPOSTE.Length - 1 Then
@@ -512,7 +512,7 @@ Partial Public Class FatturePAFast
             TotImpo = Iva1 + Iva2 + Iva3 + Iva4
             TotImpoStrVal = TotImpo.ToString.Substring(0, TotImpo.ToString.IndexOf(",") + 2)
             If UBound(Split(TotImpo, ",")) = 1 Then
-                If TotImpoStrVal.LastIndexOf(",") = TotImpoStrVal.Length - 2 Then
+                If TotImpo.ToString.LastIndexOf(",") = TotImpo.ToString.Length - 2 Then
                     spostamento = 10
                     TipoChar = "0"
                 ElseIf TotImpoStrVal.LastIndexOf(",") = TotImpoStrVal.Length - 1 Then
