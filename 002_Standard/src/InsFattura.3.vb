@@ -337,7 +337,7 @@ Partial Public Class InsFattura
                     ' branch.
                     ImpInt1 = ImponibileRiga1.ToString.Substring(0, ImponibileRiga1.ToString.IndexOf(",") + 2)
                     If Split(ImponibileRiga1, ",").GetUpperBound(0) = 1 Then
-                        If ImpInt1.LastIndexOf(",") = ImpInt1.Length - 2 Then
+                        If ImponibileRiga1.ToString.LastIndexOf(",") = ImponibileRiga1.ToString.Length - 2 Then
                             spazio = 10
                             Arrotonda = "0"
                         ElseIf ImpInt1.LastIndexOf(",") = ImpInt1.Length - 1 Then
@@ -361,7 +361,7 @@ Partial Public Class InsFattura
                     ImpImposta1 = Math.Round(ImpImposta1, 2, MidpointRounding.AwayFromZero)
                     ImpstInt1 = ImpImposta1.ToString.Substring(0, ImpImposta1.ToString.IndexOf(",") + 2)
                     If Split(ImpImposta1, ",").GetUpperBound(0) = 1 Then
-                        If ImpstInt1.LastIndexOf(",") = ImpstInt1.Length - 2 Then
+                        If ImpImposta1.ToString.LastIndexOf(",") = ImpImposta1.ToString.Length - 2 Then
                             spazio = 10
                             Arrotonda = "0"
                         ElseIf ImpstInt1.LastIndexOf(",") = ImpstInt1.Length - 1 Then
@@ -377,7 +377,7 @@ Partial Public Class InsFattura
                     e.Graphics.DrawString(ImpImposta1 & Arrotonda, font10, Brushes.Black, 300 - (Int(ImpImposta1.ToString.Length) * 5) + spazio, 873)
                     ImpInt2 = ImponibileRiga2.ToString.Substring(0, ImponibileRiga2.ToString.IndexOf(",") + 2)
                     If Split(ImponibileRiga2, ",").GetUpperBound(0) = 1 Then
-                        If ImpInt2.LastIndexOf(",") = ImpInt2.Length - 2 Then
+                        If ImponibileRiga2.ToString.LastIndexOf(",") = ImponibileRiga2.ToString.Length - 2 Then
                             spazio = 10
                             Arrotonda = "0"
                         ElseIf ImpInt2.LastIndexOf(",") = ImpInt2.Length - 1 Then
@@ -396,7 +396,7 @@ Partial Public Class InsFattura
                     ImpImposta2 = Math.Round(ImpImposta2, 2, MidpointRounding.AwayFromZero)
                     ImpstInt2 = ImpImposta2.ToString.Substring(0, ImpImposta2.ToString.IndexOf(",") + 2)
                     If Split(ImpImposta2, ",").GetUpperBound(0) = 1 Then
-                        If ImpstInt2.LastIndexOf(",") = ImpstInt2.Length - 2 Then
+                        If ImpImposta2.ToString.LastIndexOf(",") = ImpImposta2.ToString.Length - 2 Then
                             spazio = 10
                             Arrotonda = "0"
                         ElseIf ImpstInt2.LastIndexOf(",") = ImpstInt2.Length - 1 Then
@@ -412,7 +412,7 @@ Partial Public Class InsFattura
                     e.Graphics.DrawString(ImpImposta2 & Arrotonda, font10, Brushes.Black, 300 - (Int(ImpstInt2.ToString.Length) * 5) + spazio, 895)
                     Imponibile2 = ImponibileRiga3.ToString.Substring(0, ImponibileRiga3.ToString.IndexOf(",") + 2)
                     If Split(ImponibileRiga3, ",").GetUpperBound(0) = 1 Then
-                        If Imponibile2.LastIndexOf(",") = Imponibile2.Length - 2 Then
+                        If ImponibileRiga3.ToString.LastIndexOf(",") = ImponibileRiga3.ToString.Length - 2 Then
                             spazio = 10
                             Arrotonda = "0"
                         ElseIf Imponibile2.LastIndexOf(",") = Imponibile2.Length - 1 Then
@@ -431,7 +431,7 @@ Partial Public Class InsFattura
                     ImpImposta3 = Math.Round(ImpImposta3, 2, MidpointRounding.AwayFromZero)
                     ImpstInt4 = ImpImposta3.ToString.Substring(0, ImpImposta3.ToString.IndexOf(",") + 2)
                     If Split(ImpImposta3, ",").GetUpperBound(0) = 1 Then
-                        If ImpstInt4.LastIndexOf(",") = ImpstInt4.Length - 2 Then
+                        If ImpImposta3.ToString.LastIndexOf(",") = ImpImposta3.ToString.Length - 2 Then
                             spazio = 10
                             Arrotonda = "0"
                         ElseIf ImpstInt4.LastIndexOf(",") = ImpstInt4.Length - 1 Then
@@ -447,7 +447,7 @@ Partial Public Class InsFattura
                     e.Graphics.DrawString(ImpImposta3 & Arrotonda, font10, Brushes.Black, 300 - (Int(ImpstInt4.ToString.Length) * 5) + spazio, 917)
                     Imponibile4 = ImponibileRiga4.ToString.Substring(0, ImponibileRiga4.ToString.IndexOf(",") + 2)
                     If Split(Imponibile4, ",").GetUpperBound(0) = 1 Then
-                        If Imponibile4.LastIndexOf(",") = Imponibile4.Length - 2 Then
+                        If ImponibileRiga4.ToString.LastIndexOf(",") = ImponibileRiga4.ToString.Length - 2 Then
                             spazio = 10
                             Arrotonda = "0"
                         ElseIf Imponibile4.LastIndexOf(",") = Imponibile4.Length - 1 Then
@@ -466,7 +466,7 @@ Partial Public Class InsFattura
                     ImpImposta4 = Math.Round(ImpImposta4, 2, MidpointRounding.AwayFromZero)
                     ImpstInt2 = ImpImposta4.ToString.Substring(0, ImpImposta4.ToString.IndexOf(",") + 2)
                     If Split(ImpImposta4, ",").GetUpperBound(0) = 1 Then
-                        If ImpstInt2.LastIndexOf(",") = ImpstInt2.Length - 2 Then
+                        If ImpImposta4.ToString.LastIndexOf(",") = ImpImposta4.ToString.Length - 2 Then
                             spazio = 10
                             Arrotonda = "0"
                         ElseIf ImpstInt2.LastIndexOf(",") = ImpstInt2.Length - 1 Then
@@ -485,7 +485,7 @@ Partial Public Class InsFattura
             TotImposta = SpImposta + SpImponibile + ImpImponibile3 + ImpImponibile4
             ImpIvaR11 = TotImposta.ToString.Substring(0, TotImposta.ToString.IndexOf(",") + 2)
             If Split(TotImposta, ",").GetUpperBound(0) = 1 Then
-                If ImpIvaR11.LastIndexOf(",") = ImpIvaR11.Length - 2 Then
+                If TotImposta.ToString.LastIndexOf(",") = TotImposta.ToString.Length - 2 Then
                     spazio = 10
                     Arrotonda = "0"
                 ElseIf ImpIvaR11.LastIndexOf(",") = ImpIvaR11.Length - 1 Then
@@ -505,7 +505,7 @@ Partial Public Class InsFattura
             TotImponibileRiga1 = ImponibileRiga1 + ImponibileRiga2 + ImponibileRiga3 + ImponibileRiga4
             ImpImponibileR11 = TotImponibileRiga1.ToString.Substring(0, TotImponibileRiga1.ToString.IndexOf(",") + 2)
             If Split(TotImponibileRiga1, ",").GetUpperBound(0) = 1 Then
-                If ImpImponibileR11.LastIndexOf(",") = ImpImponibileR11.Length - 2 Then
+                If TotImponibileRiga1.ToString.LastIndexOf(",") = TotImponibileRiga1.ToString.Length - 2 Then
                     spazio = 10
                     Arrotonda = "0"
                 ElseIf ImpImponibileR11.LastIndexOf(",") = ImpImponibileR11.Length - 1 Then
@@ -523,9 +523,9 @@ Partial Public Class InsFattura
             ' "* 1" forces the three extra-charge boxes to be read as numbers. An empty or
             ' non-numeric box throws here.
             ImpImponibile1 = TotImponibileRiga1 - TotImposta + TextBox15.Text * 1 + TextBox16.Text * 1 + TextBox17.Text * 1
-            ImpImponibileR2 = ImpImponibile1.ToString.Substring(0, ImpImponibileR2.ToString.IndexOf(",") + 2)
+            ImpImponibileR2 = ImpImponibile1.ToString.Substring(0, ImpImponibile1.ToString.IndexOf(",") + 2)
             If Split(ImpImponibile1, ",").GetUpperBound(0) = 1 Then
-                If ImpImponibileR2.LastIndexOf(",") = ImpImponibileR2.Length - 2 Then
+                If ImpImponibile1.ToString.LastIndexOf(",") = ImpImponibile1.ToString.Length - 2 Then
                     spazio = 10
                     Arrotonda = "0"
                 ElseIf ImpImponibileR2.LastIndexOf(",") = ImpImponibileR2.Length - 1 Then
@@ -542,7 +542,7 @@ Partial Public Class InsFattura
             TotImposta = ImpImposta1 + ImpImposta2 + ImpImposta3 + ImpImposta4
             ImpIvaR31 = TotImposta.ToString.Substring(0, TotImposta.ToString.IndexOf(",") + 2)
             If Split(TotImposta, ",").GetUpperBound(0) = 1 Then
-                If ImpIvaR31.LastIndexOf(",") = ImpIvaR31.Length - 2 Then
+                If TotImposta.ToString.LastIndexOf(",") = TotImposta.ToString.Length - 2 Then
                     spazio = 10
                     Arrotonda = "0"
                 ElseIf ImpIvaR31.LastIndexOf(",") = ImpIvaR31.Length - 1 Then
