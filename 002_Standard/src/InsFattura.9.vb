@@ -298,7 +298,7 @@ Partial Public Class InsFattura
                     ' value with no comma gets ",00".
                     trasporto = tot10.ToString.Substring(0, tot10.ToString.IndexOf(",") + 2)
                     If UBound(Split(tot10, ",")) = 1 Then
-                        If trasporto.LastIndexOf(",") = trasporto.Length - 2 Then
+                        If tot10.ToString.LastIndexOf(",") = tot10.ToString.Length - 2 Then
                             iva5 = 10 : suffisso = "0"
                         ElseIf trasporto.LastIndexOf(",") = trasporto.Length - 1 Then
                             iva5 = 20 : suffisso = "00"
@@ -319,7 +319,7 @@ Partial Public Class InsFattura
                     piva1 = Math.Round(piva1, 2, MidpointRounding.AwayFromZero)
                     str11 = piva1.ToString.Substring(0, piva1.ToString.IndexOf(",") + 2)
                     If UBound(Split(piva1, ",")) = 1 Then
-                        If str11.LastIndexOf(",") = str11.Length - 2 Then
+                        If piva1.ToString.LastIndexOf(",") = piva1.ToString.Length - 2 Then
                             iva5 = 10 : suffisso = "0"
                         ElseIf str11.LastIndexOf(",") = str11.Length - 1 Then
                             iva5 = 20 : suffisso = "00"
@@ -332,7 +332,7 @@ Partial Public Class InsFattura
                     e.Graphics.DrawString(piva1 & suffisso, font10, Brushes.Black, 300 - (Int((piva1.ToString.Length) * 5)) + iva5, 873)
                     stringa3 = tot20.ToString.Substring(0, tot20.ToString.IndexOf(",") + 2)
                     If UBound(Split(tot20, ",")) = 1 Then
-                        If stringa3.LastIndexOf(",") = stringa3.Length - 2 Then
+                        If tot20.ToString.LastIndexOf(",") = tot20.ToString.Length - 2 Then
                             iva5 = 10 : suffisso = "0"
                         ElseIf stringa3.LastIndexOf(",") = stringa3.Length - 1 Then
                             iva5 = 20 : suffisso = "00"
@@ -348,7 +348,7 @@ Partial Public Class InsFattura
                     piva2 = Math.Round(piva2, 2, MidpointRounding.AwayFromZero)
                     Stringa1 = piva2.ToString.Substring(0, piva2.ToString.IndexOf(",") + 2)
                     If UBound(Split(piva2, ",")) = 1 Then
-                        If Stringa1.LastIndexOf(",") = Stringa1.Length - 2 Then
+                        If piva2.ToString.LastIndexOf(",") = piva2.ToString.Length - 2 Then
                             iva5 = 10 : suffisso = "0"
                         ElseIf Stringa1.LastIndexOf(",") = Stringa1.Length - 1 Then
                             iva5 = 20 : suffisso = "00"
@@ -362,7 +362,7 @@ Partial Public Class InsFattura
 
                     Stringa2 = tot30.ToString.Substring(0, tot30.ToString.IndexOf(",") + 2)
                     If UBound(Split(tot30, ",")) = 1 Then
-                        If Stringa2.LastIndexOf(",") = Stringa2.Length - 2 Then
+                        If tot30.ToString.LastIndexOf(",") = tot30.ToString.Length - 2 Then
                             iva5 = 10 : suffisso = "0"
                         ElseIf Stringa2.LastIndexOf(",") = Stringa2.Length - 1 Then
                             iva5 = 20 : suffisso = "00"
@@ -378,7 +378,7 @@ Partial Public Class InsFattura
                     piva3 = Math.Round(piva3, 2, MidpointRounding.AwayFromZero)
                     str31 = piva3.ToString.Substring(0, piva3.ToString.IndexOf(",") + 2)
                     If UBound(Split(piva3, ",")) = 1 Then
-                        If str31.LastIndexOf(",") = str31.Length - 2 Then
+                        If piva3.ToString.LastIndexOf(",") = piva3.ToString.Length - 2 Then
                             iva5 = 10 : suffisso = "0"
                         ElseIf str31.LastIndexOf(",") = str31.Length - 1 Then
                             iva5 = 20 : suffisso = "00"
@@ -392,7 +392,7 @@ Partial Public Class InsFattura
 
                     stringa4 = tot40.ToString.Substring(0, tot40.ToString.IndexOf(",") + 2)
                     If UBound(Split(stringa4, ",")) = 1 Then
-                        If stringa4.LastIndexOf(",") = stringa4.Length - 2 Then
+                        If tot40.ToString.LastIndexOf(",") = tot40.ToString.Length - 2 Then
                             iva5 = 10 : suffisso = "0"
                         ElseIf stringa4.LastIndexOf(",") = stringa4.Length - 1 Then
                             iva5 = 20 : suffisso = "00"
@@ -410,7 +410,7 @@ Partial Public Class InsFattura
                     str41 = piva4.ToString.Substring(0, piva4.ToString.IndexOf(",") + 2)
 
                     If UBound(Split(piva4, ",")) = 1 Then
-                        If str41.LastIndexOf(",") = str41.Length - 2 Then
+                        If piva4.ToString.LastIndexOf(",") = piva4.ToString.Length - 2 Then
                             iva5 = 10 : suffisso = "0"
                         ElseIf str41.LastIndexOf(",") = str41.Length - 1 Then
                             iva5 = 20 : suffisso = "00"
@@ -428,7 +428,7 @@ Partial Public Class InsFattura
             totiva = totimpon1 + totimpon2 + totimpon3 + totimpon4
             str10 = totiva.ToString.Substring(0, totiva.ToString.IndexOf(",") + 2)
             If UBound(Split(totiva, ",")) = 1 Then
-                If str10.LastIndexOf(",") = str10.Length - 2 Then
+                If totiva.ToString.LastIndexOf(",") = totiva.ToString.Length - 2 Then
                     iva5 = 10 : suffisso = "0"
                 ElseIf str10.LastIndexOf(",") = str10.Length - 1 Then
                     iva5 = 20 : suffisso = "00"
@@ -443,7 +443,7 @@ Partial Public Class InsFattura
             totmanca = tot10 + tot20 + tot30 + tot40
             str20 = totmanca.ToString.Substring(0, totmanca.ToString.IndexOf(",") + 2)
             If UBound(Split(totmanca, ",")) = 1 Then
-                If str20.LastIndexOf(",") = str20.Length - 2 Then
+                If totmanca.ToString.LastIndexOf(",") = totmanca.ToString.Length - 2 Then
                     iva5 = 10 : suffisso = "0"
                 ElseIf str20.LastIndexOf(",") = str20.Length - 1 Then
                     iva5 = 20 : suffisso = "00"
@@ -458,9 +458,9 @@ Partial Public Class InsFattura
             ' non-numeric text raises an error that jumps to L0, and the rest of the summary is
             ' not drawn. Example: totmanca 122, totiva 22 and charges 5, 0, 0 give 105.
             stringmanca = totmanca - totiva + (TextBox15.Text * 1) + (TextBox16.Text * 1) + (TextBox17.Text * 1)
-            str30 = stringmanca.ToString.Substring(0, str30.ToString.IndexOf(",") + 2)
+            str30 = stringmanca.ToString.Substring(0, stringmanca.ToString.IndexOf(",") + 2)
             If UBound(Split(stringmanca, ",")) = 1 Then
-                If str30.LastIndexOf(",") = str30.Length - 2 Then
+                If stringmanca.ToString.LastIndexOf(",") = stringmanca.ToString.Length - 2 Then
                     iva5 = 10 : suffisso = "0"
                 ElseIf str30.LastIndexOf(",") = str30.Length - 1 Then
                     iva5 = 20 : suffisso = "00"
@@ -475,7 +475,7 @@ Partial Public Class InsFattura
             oldtotale = piva1 + piva2 + piva3 + piva4
             str40 = oldtotale.ToString.Substring(0, oldtotale.ToString.IndexOf(",") + 2)
             If UBound(Split(oldtotale, ",")) = 1 Then
-                If str40.LastIndexOf(",") = str40.Length - 2 Then
+                If oldtotale.ToString.LastIndexOf(",") = oldtotale.ToString.Length - 2 Then
                     iva5 = 10 : suffisso = "0"
                 ElseIf str40.LastIndexOf(",") = str40.Length - 1 Then
                     iva5 = 20 : suffisso = "00"
