@@ -256,7 +256,7 @@ Partial Public Class InsPreventivo
                     ' "0" suffix and x = 210 - 20 + 10 = 200.
                     Stringa = VTotIVA1.ToString.Substring(0, VTotIVA1.ToString.IndexOf(",") + 2)
                     If UBound(Split(VTotIVA1, ",")) = 1 Then
-                        If Stringa.LastIndexOf(",") = Stringa.Length - 2 Then
+                        If VTotIVA1.ToString.LastIndexOf(",") = VTotIVA1.ToString.Length - 2 Then
                             Spazio = 10
                             space = "0"
                         ElseIf Stringa.LastIndexOf(",") = Stringa.Length - 1 Then
@@ -278,7 +278,7 @@ Partial Public Class InsPreventivo
 
                     cent = VTotIVA2.ToString.Substring(0, VTotIVA2.ToString.IndexOf(",") + 2)
                     If UBound(Split(VTotIVA2, ",")) = 1 Then
-                        If cent.LastIndexOf(",") = cent.Length - 2 Then
+                        If VTotIVA2.ToString.LastIndexOf(",") = VTotIVA2.ToString.Length - 2 Then
                             Spazio = 10
                             space = "0"
                         ElseIf cent.LastIndexOf(",") = cent.Length - 1 Then
@@ -301,7 +301,7 @@ Partial Public Class InsPreventivo
                     VIVA2 = Math.Round(VIVA2, 2, MidpointRounding.AwayFromZero)
                     Dim ANT2 As String = VIVA2.ToString.Substring(0, VIVA2.ToString.IndexOf(",") + 2)
                     If UBound(Split(VIVA2, ",")) = 1 Then
-                        If ANT2.LastIndexOf(",") = ANT2.Length - 2 Then
+                        If VIVA2.ToString.LastIndexOf(",") = VIVA2.ToString.Length - 2 Then
                             Spazio = 10
                             space = "0"
                         ElseIf ANT2.LastIndexOf(",") = ANT2.Length - 1 Then
@@ -317,7 +317,7 @@ Partial Public Class InsPreventivo
                     e.Graphics.DrawString(VIVA2 & space, FontTesto10, Brushes.Black, 300 - (Int(ANT2.ToString.Length) * 5) + Spazio, 895)
                     ANT = VTotIVA3.ToString.Substring(0, VTotIVA3.ToString.IndexOf(",") + 2)
                     If UBound(Split(VTotIVA3, ",")) = 1 Then
-                        If ANT.LastIndexOf(",") = ANT.Length - 2 Then
+                        If VTotIVA3.ToString.LastIndexOf(",") = VTotIVA3.ToString.Length - 2 Then
                             Spazio = 10
                             space = "0"
                         ElseIf ANT.LastIndexOf(",") = ANT.Length - 1 Then
@@ -337,7 +337,7 @@ Partial Public Class InsPreventivo
                     VIVA3 = Math.Round(VIVA3, 2, MidpointRounding.AwayFromZero)
                     Dim ANT3 As String = VIVA3.ToString.Substring(0, VIVA3.ToString.IndexOf(",") + 2)
                     If UBound(Split(VIVA3, ",")) = 1 Then
-                        If ANT3.LastIndexOf(",") = ANT3.Length - 2 Then
+                        If VIVA3.ToString.LastIndexOf(",") = VIVA3.ToString.Length - 2 Then
                             Spazio = 10
                             space = "0"
                         ElseIf ANT3.LastIndexOf(",") = ANT3.Length - 1 Then
@@ -353,7 +353,7 @@ Partial Public Class InsPreventivo
                     e.Graphics.DrawString(VIVA3 & space, FontTesto10, Brushes.Black, 300 - (Int(ANT3.ToString.Length) * 5) + Spazio, 917)
                     ANT = VTotIVA4.ToString.Substring(0, VTotIVA4.ToString.IndexOf(",") + 2)
                     If UBound(Split(ANT, ",")) = 1 Then
-                        If ANT.LastIndexOf(",") = ANT.Length - 2 Then
+                        If VTotIVA4.ToString.LastIndexOf(",") = VTotIVA4.ToString.Length - 2 Then
                             Spazio = 10
                             space = "0"
                         ElseIf ANT.LastIndexOf(",") = ANT.Length - 1 Then
@@ -373,7 +373,7 @@ Partial Public Class InsPreventivo
                     VIVA4 = Math.Round(VIVA4, 2, MidpointRounding.AwayFromZero)
                     Dim ANT4 As String = VIVA4.ToString.Substring(0, VIVA4.ToString.IndexOf(",") + 2)
                     If UBound(Split(VIVA4, ",")) = 1 Then
-                        If ANT4.LastIndexOf(",") = ANT4.Length - 2 Then
+                        If VIVA4.ToString.LastIndexOf(",") = VIVA4.ToString.Length - 2 Then
                             Spazio = 10
                             space = "0"
                         ElseIf ANT4.LastIndexOf(",") = ANT4.Length - 1 Then
@@ -396,7 +396,7 @@ Partial Public Class InsPreventivo
             TotImposta = VSCONTO1 + VSCONTO2 + VSCONTO3 + VSCONTO4
             Dim ANT5 As String = TotImposta.ToString.Substring(0, TotImposta.ToString.IndexOf(",") + 2)
             If UBound(Split(TotImposta, ",")) = 1 Then
-                If ANT5.LastIndexOf(",") = ANT5.Length - 2 Then
+                If TotImposta.ToString.LastIndexOf(",") = TotImposta.ToString.Length - 2 Then
                     Spazio = 10
                     space = "0"
                 ElseIf ANT5.LastIndexOf(",") = ANT5.Length - 1 Then
@@ -416,7 +416,7 @@ Partial Public Class InsPreventivo
 
             ANT = VTot.ToString.Substring(0, VTot.ToString.IndexOf(",") + 2)
             If UBound(Split(VTot, ",")) = 1 Then
-                If ANT.LastIndexOf(",") = ANT.Length - 2 Then
+                If VTot.ToString.LastIndexOf(",") = VTot.ToString.Length - 2 Then
                     Spazio = 10
                     space = "0"
                 ElseIf ANT.LastIndexOf(",") = ANT.Length - 1 Then
@@ -438,9 +438,9 @@ Partial Public Class InsPreventivo
             VSPESETRASP = VTot - TotImposta + 1 * TextBox15.Text + 1 * TextBox16.Text + 1 * TextBox17.Text
 
             '************PORTO SPESE TRASPORTO E VARIE********************************************************************************************
-            ANTSPESE = VSPESETRASP.ToString.Substring(0, ANTSPESE.ToString.IndexOf(",") + 2)
+            ANTSPESE = VSPESETRASP.ToString.Substring(0, VSPESETRASP.ToString.IndexOf(",") + 2)
             If UBound(Split(VSPESETRASP, ",")) = 1 Then
-                If ANTSPESE.LastIndexOf(",") = ANTSPESE.Length - 2 Then
+                If VSPESETRASP.ToString.LastIndexOf(",") = VSPESETRASP.ToString.Length - 2 Then
                     Spazio = 10
                     space = "0"
                 ElseIf ANTSPESE.LastIndexOf(",") = ANTSPESE.Length - 1 Then
@@ -464,7 +464,7 @@ Partial Public Class InsPreventivo
 
             ANTIVA = VTOTIVA.ToString.Substring(0, VTOTIVA.ToString.IndexOf(",") + 2)
             If UBound(Split(VTOTIVA, ",")) = 1 Then
-                If ANTIVA.LastIndexOf(",") = ANTIVA.Length - 2 Then
+                If VTOTIVA.ToString.LastIndexOf(",") = VTOTIVA.ToString.Length - 2 Then
                     Spazio = 10
                     space = "0"
                 ElseIf ANTIVA.LastIndexOf(",") = ANTIVA.Length - 1 Then
