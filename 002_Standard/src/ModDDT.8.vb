@@ -83,8 +83,7 @@ Partial Public Class ModDDT
                 DataGridView1.Rows(i).Cells(7).Value = Rs3(7)
                 A = (Rs3(4) * Rs3(5)) - Rs3(7) + ((Rs3(4) * Rs3(5)) - Rs3(7)) * Rs3(6)
 
-                ' Int truncates, so a discount below 1 takes the no-discount branch.
-                If Int(DataGridView1.Rows(i).Cells(7).Value) <> 0 Then
+                If CDbl(DataGridView1.Rows(i).Cells(7).Value) <> 0 Then
                     Dim TOTR As Double = DataGridView1.Rows(i).Cells(4).Value
                     Dim SCOR As Double = DataGridView1.Rows(i).Cells(7).Value
                     Dim QTAR As Double = DataGridView1.Rows(i).Cells(1).Value
@@ -107,6 +106,7 @@ Partial Public Class ModDDT
                     Dim detimponibl As Object = Math.Round((TOTR + (TOTR - SCOR / QTAR) * aliquota / 100) * QTAR - SCOR, 2, MidpointRounding.AwayFromZero)
                     DataGridView1.Rows(i).Cells(8).Value = detimponibl
                 Else
+                    Combo11 = 0
                     Select Case DataGridView1.Rows(i).Cells(6).Value.ToString
                         Case "Esente"
                             Combo11 = 0
