@@ -93,7 +93,7 @@ Partial Public Class ModFattura
                 Cod1 = insiemerighe1(6)
                 DataGridView1.Rows(indice).Cells(7).Value = insiemerighe1(7)
                 prezzolordo = (insiemerighe1(4) * insiemerighe1(5)) - insiemerighe1(7) + (((insiemerighe1(4) * insiemerighe1(5)) - insiemerighe1(7)) * insiemerighe1(6))
-                If Int(DataGridView1.Rows(indice).Cells(7).Value) <> 0 Then
+                If CDbl(DataGridView1.Rows(indice).Cells(7).Value) <> 0 Then
 
                     totlnet = prezzonetto
                     Scontoin = DataGridView1.Rows(indice).Cells(7).Value
@@ -103,7 +103,7 @@ Partial Public Class ModFattura
                     totllor = Math.Round((totlnet * Quantita) - Scontoin, 2, MidpointRounding.AwayFromZero)
                     totnet = Math.Round((totllor * Percent) / 100, 2, MidpointRounding.AwayFromZero)
 
-                    ' A discount of 1 or more is spread over the units before VAT is added.
+                    ' A discount is spread over the units before VAT is added.
                     ' Example: price 10, quantity 2, discount 4, rate 22: (10 + (10 - 2) * 22 /
                     ' 100) * 2 - 4 = 19.52.
                     DataGridView1.Rows(indice).Cells(8).Value = Math.Round(((prezzonetto + ((prezzonetto - (Scontoin / Quantita)) * Percent / 100)) * Quantita) - Scontoin, 2, MidpointRounding.AwayFromZero)
@@ -112,9 +112,9 @@ Partial Public Class ModFattura
                 Else
                     ''''' modifica per stampare dovuta a bug 18/12/2014
                     Percentuale = Cod1 * 100
-                    ' A discount whose integer part is 0 (e.g. 0,50) comes here and is taken from
-                    ' each unit after VAT, then multiplied by the quantity. Example: price 10,
-                    ' rate 22, discount 0,50, quantity 2: round(10 + 2.2 - 0.5) * 2 = 23.40.
+                    ' A line without discount comes here: the unit price with VAT is rounded, then
+                    ' multiplied by the quantity. Example: price 10, rate 22, quantity 2:
+                    ' round(10 + 2.2) * 2 = 24.40.
                     DataGridView1.Rows(indice).Cells(8).Value = Math.Round(prezzonetto + (prezzonetto * (Percentuale / 100)) - DataGridView1.Rows(indice).Cells(7).Value, 2, MidpointRounding.AwayFromZero) * DataGridView1.Rows(indice).Cells(1).Value
                 End If
 
