@@ -199,7 +199,7 @@ Partial Public Class ModFatturaR
                     ' kept.
                     giova = importo20.ToString.Substring(0, importo20.ToString.IndexOf(",") + 2)
                     If UBound(Split(importo20, ",")) = 1 Then
-                        If giova.LastIndexOf(",") = giova.Length - 2 Then
+                        If importo20.ToString.LastIndexOf(",") = importo20.ToString.Length - 2 Then
                             pto = 10
                             resto = "0"
                         ElseIf giova.LastIndexOf(",") = giova.Length - 1 Then
@@ -223,7 +223,7 @@ Partial Public Class ModFatturaR
                     Dim giopr As String
                     giopr = importo10.ToString.Substring(0, importo10.ToString.IndexOf(",") + 2)
                     If UBound(Split(importo10, ",")) = 1 Then
-                        If giopr.LastIndexOf(",") = giopr.Length - 2 Then
+                        If importo10.ToString.LastIndexOf(",") = importo10.ToString.Length - 2 Then
                             pto = 10
                             resto = "0"
                         ElseIf giopr.LastIndexOf(",") = giopr.Length - 1 Then
@@ -247,7 +247,7 @@ Partial Public Class ModFatturaR
                     Dim giova2 As String
                     giova2 = Iva10.ToString.Substring(0, Iva10.ToString.IndexOf(",") + 2)
                     If UBound(Split(Iva10, ",")) = 1 Then
-                        If giova2.LastIndexOf(",") = giova2.Length - 2 Then
+                        If Iva10.ToString.LastIndexOf(",") = Iva10.ToString.Length - 2 Then
                             pto = 10
                             resto = "0"
                         ElseIf giova2.LastIndexOf(",") = giova2.Length - 1 Then
@@ -266,7 +266,7 @@ Partial Public Class ModFatturaR
                     Dim giot As String
                     giot = importo4.ToString.Substring(0, importo4.ToString.IndexOf(",") + 2)
                     If UBound(Split(importo4, ",")) = 1 Then
-                        If giot.LastIndexOf(",") = giot.Length - 2 Then
+                        If importo4.ToString.LastIndexOf(",") = importo4.ToString.Length - 2 Then
                             pto = 10
                             resto = "0"
                         ElseIf giot.LastIndexOf(",") = giot.Length - 1 Then
@@ -287,7 +287,7 @@ Partial Public Class ModFatturaR
                     Dim giocu As String
                     giocu = Iva4.ToString.Substring(0, Iva4.ToString.IndexOf(",") + 2)
                     If UBound(Split(Iva4, ",")) = 1 Then
-                        If giocu.LastIndexOf(",") = giocu.Length - 2 Then
+                        If Iva4.ToString.LastIndexOf(",") = Iva4.ToString.Length - 2 Then
                             pto = 10
                             resto = "0"
                         ElseIf giocu.LastIndexOf(",") = giocu.Length - 1 Then
@@ -305,7 +305,7 @@ Partial Public Class ModFatturaR
                     Dim giova3 As String
                     giova3 = importo22.ToString.Substring(0, importo22.ToString.IndexOf(",") + 2)
                     If UBound(Split(giova3, ",")) = 1 Then
-                        If giova3.LastIndexOf(",") = giova3.Length - 2 Then
+                        If importo22.ToString.LastIndexOf(",") = importo22.ToString.Length - 2 Then
                             pto = 10
                             resto = "0"
                         ElseIf giova3.LastIndexOf(",") = giova3.Length - 1 Then
@@ -325,7 +325,7 @@ Partial Public Class ModFatturaR
                     Dim giotot As String
                     giotot = Iva22.ToString.Substring(0, Iva22.ToString.IndexOf(",") + 2)
                     If UBound(Split(Iva22, ",")) = 1 Then
-                        If giotot.LastIndexOf(",") = giotot.Length - 2 Then
+                        If Iva22.ToString.LastIndexOf(",") = Iva22.ToString.Length - 2 Then
                             pto = 10
                             resto = "0"
                         ElseIf giotot.LastIndexOf(",") = giotot.Length - 1 Then
@@ -349,7 +349,7 @@ Partial Public Class ModFatturaR
             Dim giocom As String
             giocom = TOTImp.ToString.Substring(0, TOTImp.ToString.IndexOf(",") + 2)
             If UBound(Split(TOTImp, ",")) = 1 Then
-                If giocom.LastIndexOf(",") = giocom.Length - 2 Then
+                If TOTImp.ToString.LastIndexOf(",") = TOTImp.ToString.Length - 2 Then
                     pto = 10
                     resto = "0"
                 ElseIf giocom.LastIndexOf(",") = giocom.Length - 1 Then
@@ -368,7 +368,7 @@ Partial Public Class ModFatturaR
             Dim giocom2 As String
             giocom2 = TotCompl.ToString.Substring(0, TotCompl.ToString.IndexOf(",") + 2)
             If UBound(Split(TotCompl, ",")) = 1 Then
-                If giocom2.LastIndexOf(",") = giocom2.Length - 2 Then
+                If TotCompl.ToString.LastIndexOf(",") = TotCompl.ToString.Length - 2 Then
                     pto = 10
                     resto = "0"
                 ElseIf giocom2.LastIndexOf(",") = giocom2.Length - 1 Then
@@ -389,9 +389,9 @@ Partial Public Class ModFatturaR
             ' 0 = 117.
             TotDoc = TotCompl - TOTImp + (TextBox15.Text * 1) + (TextBox16.Text * 1) + (TextBox17.Text * 1)
             Dim giobmc As String
-            giobmc = TotDoc.ToString.Substring(0, TotImpComp.ToString.IndexOf(",") + 2)
+            giobmc = TotDoc.ToString.Substring(0, TotDoc.ToString.IndexOf(",") + 2)
             If UBound(Split(TotDoc, ",")) = 1 Then
-                If giobmc.LastIndexOf(",") = giobmc.Length - 2 Then
+                If TotDoc.ToString.LastIndexOf(",") = TotDoc.ToString.Length - 2 Then
                     pto = 10
                     resto = "0"
                 ElseIf giobmc.LastIndexOf(",") = giobmc.Length - 1 Then
@@ -411,7 +411,7 @@ Partial Public Class ModFatturaR
             Dim giocempl As String
             giocempl = TOTDocIva.ToString.Substring(0, TOTDocIva.ToString.IndexOf(",") + 2)
             If UBound(Split(TOTDocIva, ",")) = 1 Then
-                If giocempl.LastIndexOf(",") = giocempl.Length - 2 Then
+                If TOTDocIva.ToString.LastIndexOf(",") = TOTDocIva.ToString.Length - 2 Then
                     pto = 10
                     resto = "0"
                 ElseIf giocempl.LastIndexOf(",") = giocempl.Length - 1 Then
