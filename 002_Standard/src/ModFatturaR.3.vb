@@ -294,7 +294,7 @@ Partial Public Class ModFatturaR
                     ' comma and gets ",00".
                     Salt = Impon1.ToString.Substring(0, Impon1.ToString.IndexOf(",") + 2)
                     If UBound(Split(Impon1, ",")) = 1 Then
-                        If Salt.LastIndexOf(",") = Salt.Length - 2 Then
+                        If Impon1.ToString.LastIndexOf(",") = Impon1.ToString.Length - 2 Then
                             Spazio = 10
                             Zeri = "0"
                         ElseIf Salt.LastIndexOf(",") = Salt.Length - 1 Then
@@ -316,7 +316,7 @@ Partial Public Class ModFatturaR
 
                     Salt = Impon2.ToString.Substring(0, Impon2.ToString.IndexOf(",") + 2)
                     If UBound(Split(Impon2, ",")) = 1 Then
-                        If Salt.LastIndexOf(",") = Salt.Length - 2 Then
+                        If Impon2.ToString.LastIndexOf(",") = Impon2.ToString.Length - 2 Then
                             Spazio = 10
                             Zeri = "0"
                         ElseIf Salt.LastIndexOf(",") = Salt.Length - 1 Then
@@ -338,7 +338,7 @@ Partial Public Class ModFatturaR
                     Imposta2 = Math.Round(Imposta2, 2, MidpointRounding.AwayFromZero) 'arrotondo
                     Stot = Imposta2.ToString.Substring(0, Imposta2.ToString.IndexOf(",") + 2)
                     If UBound(Split(Imposta2, ",")) = 1 Then
-                        If Stot.LastIndexOf(",") = Stot.Length - 2 Then
+                        If Imposta2.ToString.LastIndexOf(",") = Imposta2.ToString.Length - 2 Then
                             Spazio = 10 : Zeri = "0"
                         ElseIf Stot.LastIndexOf(",") = Stot.Length - 1 Then
                             Spazio = 20 : Zeri = "00"
@@ -352,7 +352,7 @@ Partial Public Class ModFatturaR
 
                     Salt = Impon3.ToString.Substring(0, Impon3.ToString.IndexOf(",") + 2)
                     If UBound(Split(Impon3, ",")) = 1 Then
-                        If Salt.LastIndexOf(",") = Salt.Length - 2 Then
+                        If Impon3.ToString.LastIndexOf(",") = Impon3.ToString.Length - 2 Then
                             Spazio = 10
                             Zeri = "0"
                         ElseIf Salt.LastIndexOf(",") = Salt.Length - 1 Then
@@ -372,7 +372,7 @@ Partial Public Class ModFatturaR
                     Imposta3 = Math.Round(Imposta3, 2, MidpointRounding.AwayFromZero) 'arrotondo
                     Stot = Imposta3.ToString.Substring(0, Imposta3.ToString.IndexOf(",") + 2)
                     If UBound(Split(Imposta3, ",")) = 1 Then
-                        If Stot.LastIndexOf(",") = Stot.Length - 2 Then
+                        If Imposta3.ToString.LastIndexOf(",") = Imposta3.ToString.Length - 2 Then
                             Spazio = 10 : Zeri = "0"
                         ElseIf Stot.LastIndexOf(",") = Stot.Length - 1 Then
                             Spazio = 20 : Zeri = "00"
@@ -386,7 +386,7 @@ Partial Public Class ModFatturaR
 
                     Salt = Impon4.ToString.Substring(0, Impon4.ToString.IndexOf(",") + 2)
                     If UBound(Split(Salt, ",")) = 1 Then
-                        If Salt.LastIndexOf(",") = Salt.Length - 2 Then
+                        If Impon4.ToString.LastIndexOf(",") = Impon4.ToString.Length - 2 Then
                             Spazio = 10
                             Zeri = "0"
                         ElseIf Salt.LastIndexOf(",") = Salt.Length - 1 Then
@@ -406,7 +406,7 @@ Partial Public Class ModFatturaR
                     Imposta4 = Math.Round(Imposta4, 2, MidpointRounding.AwayFromZero) 'arrotondo
                     Stot = Imposta4.ToString.Substring(0, Imposta4.ToString.IndexOf(",") + 2)
                     If UBound(Split(Imposta4, ",")) = 1 Then
-                        If Stot.LastIndexOf(",") = Stot.Length - 2 Then
+                        If Imposta4.ToString.LastIndexOf(",") = Imposta4.ToString.Length - 2 Then
                             Spazio = 10 : Zeri = "0"
                         ElseIf Stot.LastIndexOf(",") = Stot.Length - 1 Then
                             Spazio = 20 : Zeri = "00"
@@ -427,7 +427,7 @@ Partial Public Class ModFatturaR
             'scrivo totali sommario
             ImporPS = ImpTot.ToString.Substring(0, ImpTot.ToString.IndexOf(",") + 2)
             If UBound(Split(ImpTot, ",")) = 1 Then
-                If ImporPS.LastIndexOf(",") = ImporPS.Length - 2 Then
+                If ImpTot.ToString.LastIndexOf(",") = ImpTot.ToString.Length - 2 Then
                     Spazio = 10
                     Zeri = "0"
                 ElseIf ImporPS.LastIndexOf(",") = ImporPS.Length - 1 Then
@@ -446,7 +446,7 @@ Partial Public Class ModFatturaR
             TotalePagamento = Impon1 + Impon2 + Impon3 + Impon4
             STotale = TotalePagamento.ToString.Substring(0, TotalePagamento.ToString.IndexOf(",") + 2)
             If UBound(Split(TotalePagamento, ",")) = 1 Then
-                If STotale.LastIndexOf(",") = STotale.Length - 2 Then
+                If TotalePagamento.ToString.LastIndexOf(",") = TotalePagamento.ToString.Length - 2 Then
                     Spazio = 10
                     Zeri = "0"
                 ElseIf STotale.LastIndexOf(",") = STotale.Length - 1 Then
@@ -463,9 +463,9 @@ Partial Public Class ModFatturaR
 
             'imponibile netto più spese varie
             SpeseV = TotalePagamento - ImpTot + CDbl(TextBox15.Text) * 1 + CDbl(TextBox16.Text) * 1 + CDbl(TextBox17.Text) * 1
-            Slocale = SpeseV.ToString.Substring(0, Slocale.ToString.IndexOf(",") + 2)
+            Slocale = SpeseV.ToString.Substring(0, SpeseV.ToString.IndexOf(",") + 2)
             If UBound(Split(SpeseV, ",")) = 1 Then
-                If Slocale.LastIndexOf(",") = Slocale.Length - 2 Then
+                If SpeseV.ToString.LastIndexOf(",") = SpeseV.ToString.Length - 2 Then
                     Spazio = 10
                     Zeri = "0"
                 ElseIf Slocale.LastIndexOf(",") = Slocale.Length - 1 Then
@@ -484,7 +484,7 @@ Partial Public Class ModFatturaR
             ImposteT = Imposta1 + Imposta2 + Imposta3 + Imposta4
             ImposteS = ImposteT.ToString.Substring(0, ImposteT.ToString.IndexOf(",") + 2)
             If UBound(Split(ImposteT, ",")) = 1 Then
-                If ImposteS.LastIndexOf(",") = ImposteS.Length - 2 Then
+                If ImposteT.ToString.LastIndexOf(",") = ImposteT.ToString.Length - 2 Then
                     Spazio = 10
                     Zeri = "0"
                 ElseIf ImposteS.LastIndexOf(",") = ImposteS.Length - 1 Then
