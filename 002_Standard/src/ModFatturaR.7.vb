@@ -419,8 +419,7 @@ Errore:
                 'Importo
                 aaa = (myreader4(4) * myreader4(5)) - myreader4(7) + ((myreader4(4) * myreader4(5)) - myreader4(7)) * myreader4(6)
 
-                ' Int truncates, so a discount between -1 and 1 counts as zero here.
-                If Int(DataGridView1.Rows(CiccioI).Cells(7).Value) <> 0 Then
+                If CDbl(DataGridView1.Rows(CiccioI).Cells(7).Value) <> 0 Then
 
                     'Sconto
                     image = bbb
