@@ -86,9 +86,7 @@ Partial Public Class ModPreventivo
 
                 imponibileriga = myReader2.Item(4) * myReader2.Item(5) - myReader2.Item(7) + (myReader2.Item(4) * myReader2.Item(5) - myReader2.Item(7)) * myReader2.Item(6)
 
-                ' Only the integer part is tested, so an amount below 1, such as 0,50, takes the
-                ' per-unit branch below.
-                If Int(DataGridView1.Rows(r).Cells(7).Value) <> 0 Then
+                If CDbl(DataGridView1.Rows(r).Cells(7).Value) <> 0 Then
                     SCA1 = prezzoacquisto
                     SCA2 = DataGridView1.Rows(r).Cells(7).Value
                     SCA3 = DataGridView1.Rows(r).Cells(1).Value
