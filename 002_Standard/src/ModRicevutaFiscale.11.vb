@@ -275,7 +275,7 @@ Partial Public Class ModRicevutaFiscale
                     ' separator. A value with no comma gets ",00" added and no x shift.
                     iva1totimp = iva1.ToString.Substring(0, iva1.ToString.IndexOf(",") + 2)
                     If UBound(Split(iva1, ",")) = 1 Then '5,555 - totale iva  0,56
-                        If iva1totimp.LastIndexOf(",") = iva1totimp.Length - 2 Then
+                        If iva1.ToString.LastIndexOf(",") = iva1.ToString.Length - 2 Then
                             Viva = 10
                             a = "0"
                         ElseIf iva1totimp.LastIndexOf(",") = iva1totimp.Length - 1 Then
@@ -298,7 +298,7 @@ Partial Public Class ModRicevutaFiscale
 
                     iva2totimp = iva2.ToString.Substring(0, iva2.ToString.IndexOf(",") + 2)
                     If UBound(Split(iva2, ",")) = 1 Then '5,555 - totale iva  0,56
-                        If iva2totimp.LastIndexOf(",") = iva2totimp.Length - 2 Then
+                        If iva2.ToString.LastIndexOf(",") = iva2.ToString.Length - 2 Then
                             Viva = 10
                             a = "0"
                         ElseIf iva2totimp.LastIndexOf(",") = iva2totimp.Length - 1 Then
@@ -323,7 +323,7 @@ Partial Public Class ModRicevutaFiscale
 
                     zxXCV = totiva2.ToString.Substring(0, totiva2.ToString.IndexOf(",") + 2)
                     If UBound(Split(totiva2, ",")) = 1 Then '5,555 - totale iva  0,56
-                        If zxXCV.LastIndexOf(",") = zxXCV.Length - 2 Then
+                        If totiva2.ToString.LastIndexOf(",") = totiva2.ToString.Length - 2 Then
                             Viva = 10
                             a = "0"
                         ElseIf zxXCV.LastIndexOf(",") = zxXCV.Length - 1 Then
@@ -343,7 +343,7 @@ Partial Public Class ModRicevutaFiscale
                     iva3totimp = iva3.ToString.Substring(0, iva3.ToString.IndexOf(",") + 2)
 
                     If UBound(Split(iva3, ",")) = 1 Then '5,555 - totale iva  0,56
-                        If iva3totimp.LastIndexOf(",") = iva3totimp.Length - 2 Then
+                        If iva3.ToString.LastIndexOf(",") = iva3.ToString.Length - 2 Then
                             Viva = 10
                             a = "0"
                         ElseIf iva3totimp.LastIndexOf(",") = iva3totimp.Length - 1 Then
@@ -364,7 +364,7 @@ Partial Public Class ModRicevutaFiscale
 
                     vl1 = totiva3.ToString.Substring(0, totiva3.ToString.IndexOf(",") + 2)
                     If UBound(Split(totiva3, ",")) = 1 Then '5,555 - totale iva  0,56
-                        If vl1.LastIndexOf(",") = vl1.Length - 2 Then
+                        If totiva3.ToString.LastIndexOf(",") = totiva3.ToString.Length - 2 Then
                             Viva = 10
                             a = "0"
                         ElseIf vl1.LastIndexOf(",") = vl1.Length - 1 Then
@@ -383,7 +383,7 @@ Partial Public Class ModRicevutaFiscale
                     iva4totimp = iva4.ToString.Substring(0, iva4.ToString.IndexOf(",") + 2)
 
                     If UBound(Split(iva4totimp, ",")) = 1 Then '5,555 - totale iva  0,56
-                        If iva4totimp.LastIndexOf(",") = iva4totimp.Length - 2 Then
+                        If iva4.ToString.LastIndexOf(",") = iva4.ToString.Length - 2 Then
                             Viva = 10
                             a = "0"
                         ElseIf iva4totimp.LastIndexOf(",") = iva4totimp.Length - 1 Then
@@ -403,7 +403,7 @@ Partial Public Class ModRicevutaFiscale
                     totiva4 = Round(totiva4, 2, MidpointRounding.AwayFromZero)
                     iva3totimp = totiva4.ToString.Substring(0, totiva4.ToString.IndexOf(",") + 2)
                     If UBound(Split(totiva4, ",")) = 1 Then '5,555 - totale iva  0,56
-                        If iva3totimp.LastIndexOf(",") = iva3totimp.Length - 2 Then
+                        If totiva4.ToString.LastIndexOf(",") = totiva4.ToString.Length - 2 Then
                             Viva = 10
                             a = "0"
                         ElseIf iva3totimp.LastIndexOf(",") = iva3totimp.Length - 1 Then
@@ -426,7 +426,7 @@ Partial Public Class ModRicevutaFiscale
             totimpnet = tofvasca + objgrid + objgrid8 + ZK '845,1825
             zxXCV = totimpnet.ToString.Substring(0, totimpnet.ToString.IndexOf(",") + 2)
             If UBound(Split(totimpnet, ",")) = 1 Then '5,555 - totale iva  0,56
-                If zxXCV.LastIndexOf(",") = zxXCV.Length - 2 Then
+                If totimpnet.ToString.LastIndexOf(",") = totimpnet.ToString.Length - 2 Then
                     Viva = 10
                     a = "0"
                 ElseIf zxXCV.LastIndexOf(",") = zxXCV.Length - 1 Then
@@ -445,7 +445,7 @@ Partial Public Class ModRicevutaFiscale
             totdoc = iva1 + iva2 + iva3 + iva4 '509,75 - 845,1825   +.00
             cent = totdoc.ToString.Substring(0, totdoc.ToString.IndexOf(",") + 2)
             If UBound(Split(totdoc, ",")) = 1 Then '5,555 - totale iva  0,56
-                If cent.LastIndexOf(",") = cent.Length - 2 Then
+                If totdoc.ToString.LastIndexOf(",") = totdoc.ToString.Length - 2 Then
                     Viva = 10
                     a = "0"
                 ElseIf cent.LastIndexOf(",") = cent.Length - 1 Then
@@ -464,9 +464,9 @@ Partial Public Class ModRicevutaFiscale
             ' Multiplying by 1 turns the text of TextBox15 to TextBox17 into numbers. Empty or
             ' non-numeric text raises an error, which jumps to errH and stops the page.
             totimpnet = totdoc - totimpnet + (TextBox15.Text * 1) + (TextBox16.Text * 1) + (TextBox17.Text * 1)  '845,1825  335,57 -509,6125=171,0575+45+10=226,06
-            netto = totimpnet.ToString.Substring(0, netto.ToString.IndexOf(",") + 2)
+            netto = totimpnet.ToString.Substring(0, totimpnet.ToString.IndexOf(",") + 2)
             If UBound(Split(totimpnet, ",")) = 1 Then '5,555 - totale iva  0,56
-                If netto.LastIndexOf(",") = netto.Length - 2 Then
+                If totimpnet.ToString.LastIndexOf(",") = totimpnet.ToString.Length - 2 Then
                     Viva = 10
                     a = "0"
                 ElseIf netto.LastIndexOf(",") = netto.Length - 1 Then
@@ -486,7 +486,7 @@ Partial Public Class ModRicevutaFiscale
 
             centtot = tot.ToString.Substring(0, tot.ToString.IndexOf(",") + 2)
             If UBound(Split(tot, ",")) = 1 Then '5,555 - totale iva  0,56
-                If centtot.LastIndexOf(",") = centtot.Length - 2 Then
+                If tot.ToString.LastIndexOf(",") = tot.ToString.Length - 2 Then
                     Viva = 10
                     a = "0"
                 ElseIf centtot.LastIndexOf(",") = centtot.Length - 1 Then
