@@ -343,9 +343,7 @@ errore:
                 End If
                 DataGridView1.Rows(Riga).Cells(7).Value = datadr2(7)
                 PREZZO = (datadr2(4) * datadr2(5) - datadr2(7)) + (datadr2(4) * datadr2(5) - datadr2(7)) * datadr2(6)
-                ' Int floors, so a cell 7 value between 0 and 1, such as 0.5, lands in the
-                ' Else branch. There it is subtracted once per unit instead of once per row.
-                If (Int(DataGridView1.Rows(Riga).Cells(7).Value) <> 0) Then
+                If (CDbl(DataGridView1.Rows(Riga).Cells(7).Value) <> 0) Then
 
                     Dim penza As Double = CDbl(DataGridView1.Rows(Riga).Cells(7).Value)
                     Dim quantics As Double = DataGridView1.Rows(Riga).Cells(1).Value
