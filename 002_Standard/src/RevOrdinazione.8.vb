@@ -254,9 +254,7 @@ ERR_caricamento_Fatt:
                 DataGridView1.Rows(i).Cells(7).Value = drcx(7)
                 'CALCOLO PRZZO NETTO CON SECONDO SCONTO E PRIMO PERLE QTà
                 prezzoscout = (drcx(4) * drcx(5) - drcx(7)) + ((drcx(4) * drcx(5) - drcx(7)) * drcx(6))
-                ' Int truncates, so an amount below 1 such as 0,50 takes the other branch, where
-                ' it is subtracted per unit rather than per line.
-                If Int(DataGridView1.Rows(i).Cells(7).Value) <> 0 Then
+                If CDbl(DataGridView1.Rows(i).Cells(7).Value) <> 0 Then
                     Dim sc1, prim, secon As Double
                     Dim sc2 As Integer
                     prim = prezzoscout2
