@@ -357,9 +357,7 @@ ErrHandler:
             DataGridView1.Rows(conta).Cells(7).Value = thisReaderFatture.Item(7)                 'sconto
             ivap = CDbl((thisReaderFatture.Item(4) * thisReaderFatture.Item(5)) - thisReaderFatture.Item(7) + ((thisReaderFatture.Item(4) * thisReaderFatture.Item(5)) - thisReaderFatture.Item(7)) * thisReaderFatture.Item(6))
 
-            ' Int truncates, so a discount between 0 and 1, such as 0.50, takes the no-discount
-            ' branch below.
-            If Int(DataGridView1.Rows(conta).Cells(7).Value) <> 0 Then
+            If CDbl(DataGridView1.Rows(conta).Cells(7).Value) <> 0 Then
                 Dim prezzofatture As Double = CDbl(DataGridView1.Rows(conta).Cells(4).Value)
                 Dim scontoproforma As Double = CDbl(DataGridView1.Rows(conta).Cells(7).Value)
                 Dim qta As Double = CDbl(DataGridView1.Rows(conta).Cells(1).Value)
