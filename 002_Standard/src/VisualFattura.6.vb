@@ -319,8 +319,7 @@ Err_:
                 ivanormale = CDbl(rs.Item(4) * rs.Item(5) - (rs.Item(7)) _
                  + ((rs.Item(4) * rs.Item(5) - (rs.Item(7))) * rs.Item(6)))
 
-                ' Int floors, so an amount between 0 and 1 takes the Else branch.
-                If Int(DataGridView1.Rows(i1).Cells(7).Value) <> 0 Then
+                If CDbl(DataGridView1.Rows(i1).Cells(7).Value) <> 0 Then
                     Dim imponibile1, qta1, val As Double
                     Dim valua As Integer
 
