@@ -283,7 +283,7 @@ Partial Public Class VisualFatturaR
                         ' Because Tmp keeps one decimal digit, this first branch applies whenever
                         ' the value has a comma. For example, 12,5 prints as 12,50 with x moved
                         ' right by 10.
-                        If Tmp.LastIndexOf(",") = Tmp.Length - 2 Then
+                        If DiscVal.ToString.LastIndexOf(",") = DiscVal.ToString.Length - 2 Then
                             Appoggio = 10
                             Tmp1 = "0"
                         ElseIf Tmp.LastIndexOf(",") = Tmp.Length - 1 Then
@@ -309,7 +309,7 @@ Partial Public Class VisualFatturaR
                     DiscImporto = DiscVal1.ToString.Substring(0, DiscVal1.ToString.IndexOf(",") + 2)
 
                     If UBound(Split(DiscVal1, ",")) = 1 Then
-                        If DiscImporto.LastIndexOf(",") = DiscImporto.Length - 2 Then
+                        If DiscVal1.ToString.LastIndexOf(",") = DiscVal1.ToString.Length - 2 Then
                             Appoggio = 10
                             Tmp1 = "0"
                         ElseIf DiscImporto.LastIndexOf(",") = DiscImporto.Length - 1 Then
@@ -334,7 +334,7 @@ Partial Public Class VisualFatturaR
                     DiscPercImporto = DiscPercVal1.ToString.Substring(0, DiscPercVal1.ToString.IndexOf(",") + 2)
 
                     If UBound(Split(DiscPercVal1, ",")) = 1 Then
-                        If DiscPercImporto.LastIndexOf(",") = DiscPercImporto.Length - 2 Then
+                        If DiscPercVal1.ToString.LastIndexOf(",") = DiscPercVal1.ToString.Length - 2 Then
                             Appoggio = 10
                             Tmp1 = "0"
                         ElseIf DiscPercImporto.LastIndexOf(",") = DiscPercImporto.Length - 1 Then
@@ -352,7 +352,7 @@ Partial Public Class VisualFatturaR
                     DiscImporto1 = DiscVal2.ToString.Substring(0, DiscVal2.ToString.IndexOf(",") + 2)
 
                     If UBound(Split(DiscVal2, ",")) = 1 Then
-                        If DiscImporto1.LastIndexOf(",") = DiscImporto1.Length - 2 Then
+                        If DiscVal2.ToString.LastIndexOf(",") = DiscVal2.ToString.Length - 2 Then
                             Appoggio = 10
                             Tmp1 = "0"
                         ElseIf DiscImporto1.LastIndexOf(",") = DiscImporto1.Length - 1 Then
@@ -374,7 +374,7 @@ Partial Public Class VisualFatturaR
                     DiscPercImporto1 = DiscPercVal2.ToString.Substring(0, DiscPercVal2.ToString.IndexOf(",") + 2)
 
                     If UBound(Split(DiscPercVal2, ",")) = 1 Then
-                        If DiscPercImporto1.LastIndexOf(",") = DiscPercImporto1.Length - 2 Then
+                        If DiscPercVal2.ToString.LastIndexOf(",") = DiscPercVal2.ToString.Length - 2 Then
                             Appoggio = 10
                             Tmp1 = "0"
                         ElseIf DiscPercImporto1.LastIndexOf(",") = DiscPercImporto1.Length - 1 Then
@@ -392,7 +392,7 @@ Partial Public Class VisualFatturaR
                     DiscImporto2 = DiscVal3.ToString.Substring(0, DiscVal3.ToString.IndexOf(",") + 2)
 
                     If UBound(Split(DiscImporto2, ",")) = 1 Then
-                        If DiscImporto2.LastIndexOf(",") = DiscImporto2.Length - 2 Then
+                        If DiscVal3.ToString.LastIndexOf(",") = DiscVal3.ToString.Length - 2 Then
                             Appoggio = 10
                             Tmp1 = "0"
                         ElseIf DiscImporto2.LastIndexOf(",") = DiscImporto2.Length - 1 Then
@@ -414,7 +414,7 @@ Partial Public Class VisualFatturaR
                     DiscPercImporto2 = DiscPercVal3.ToString.Substring(0, DiscPercVal3.ToString.IndexOf(",") + 2)
 
                     If UBound(Split(DiscPercVal3, ",")) = 1 Then
-                        If DiscPercImporto2.LastIndexOf(",") = DiscPercImporto2.Length - 2 Then
+                        If DiscPercVal3.ToString.LastIndexOf(",") = DiscPercVal3.ToString.Length - 2 Then
                             Appoggio = 10
                             Tmp1 = "0"
                         ElseIf DiscPercImporto2.LastIndexOf(",") = DiscPercImporto2.Length - 1 Then
@@ -440,7 +440,7 @@ Partial Public Class VisualFatturaR
             Stp = TotImponibile.ToString.Substring(0, TotImponibile.ToString.IndexOf(",") + 2)
 
             If UBound(Split(TotImponibile, ",")) = 1 Then
-                If Stp.LastIndexOf(",") = Stp.Length - 2 Then
+                If TotImponibile.ToString.LastIndexOf(",") = TotImponibile.ToString.Length - 2 Then
                     Appoggio = 10
                     Tmp1 = "0"
                 ElseIf Stp.LastIndexOf(",") = Stp.Length - 1 Then
@@ -462,7 +462,7 @@ Partial Public Class VisualFatturaR
             ScontoMerceStp = TotSenzasconto.ToString.Substring(0, TotSenzasconto.ToString.IndexOf(",") + 2)
 
             If UBound(Split(TotSenzasconto, ",")) = 1 Then
-                If ScontoMerceStp.LastIndexOf(",") = ScontoMerceStp.Length - 2 Then
+                If TotSenzasconto.ToString.LastIndexOf(",") = TotSenzasconto.ToString.Length - 2 Then
                     Appoggio = 10
                     Tmp1 = "0"
                 ElseIf ScontoMerceStp.LastIndexOf(",") = ScontoMerceStp.Length - 1 Then
@@ -481,10 +481,10 @@ Partial Public Class VisualFatturaR
 
             Differenza = TotSenzasconto - TotImponibile + (CDbl(TextBox15.Text) * 1) + (CDbl(TextBox16.Text) * 1) + (CDbl(TextBox17.Text) * 1)
 
-            ScontoMerceStp1 = Differenza.ToString.Substring(0, ScontoMerceStp1.ToString.IndexOf(",") + 2)
+            ScontoMerceStp1 = Differenza.ToString.Substring(0, Differenza.ToString.IndexOf(",") + 2)
 
             If UBound(Split(Differenza, ",")) = 1 Then
-                If ScontoMerceStp1.LastIndexOf(",") = ScontoMerceStp1.Length - 2 Then
+                If Differenza.ToString.LastIndexOf(",") = Differenza.ToString.Length - 2 Then
                     Appoggio = 10
                     Tmp1 = "0"
                 ElseIf ScontoMerceStp1.LastIndexOf(",") = ScontoMerceStp1.Length - 1 Then
@@ -507,7 +507,7 @@ Partial Public Class VisualFatturaR
             StpCons = TotIva.ToString.Substring(0, TotIva.ToString.IndexOf(",") + 2)
 
             If UBound(Split(TotIva, ",")) = 1 Then
-                If StpCons.LastIndexOf(",") = StpCons.Length - 2 Then
+                If TotIva.ToString.LastIndexOf(",") = TotIva.ToString.Length - 2 Then
                     Appoggio = 10
                     Tmp1 = "0"
                 ElseIf StpCons.LastIndexOf(",") = StpCons.Length - 1 Then
