@@ -304,9 +304,7 @@ Gestione:
 
 
 
-                ' Int truncates downward, so column-7 values from 0 up to just under 1 take the
-                ' Else branch.
-                If Int(DataGridView1.Rows(NR).Cells(7).Value) <> 0 Then
+                If CDbl(DataGridView1.Rows(NR).Cells(7).Value) <> 0 Then
                     Dim pa As Double = test2
                     Dim PC As Double = (DataGridView1.Rows(NR).Cells(7).Value)
 
