@@ -221,7 +221,7 @@ Partial Public Class VisualFatturaR
                     ' IndexOf is -1 and only the first character is kept.
                     StampaChar = Netto1.ToString.Substring(0, Netto1.ToString.IndexOf(",") + 2)
                     If UBound(Split((Netto1), ",", -1, (CompareMethod.Binary))) = 1 Then
-                        If StampaChar.LastIndexOf(",") = StampaChar.Length - 2 Then
+                        If Netto1.ToString.LastIndexOf(",") = Netto1.ToString.Length - 2 Then
                             posizioneVerticale = 10
                             stringa = "0"
                         Else
@@ -251,7 +251,7 @@ Partial Public Class VisualFatturaR
                     'IVA 2*************IMBALLO
                     StampaChar = Netto2.ToString.Substring(0, Netto2.ToString.IndexOf(",") + 2)
                     If UBound(Split((Netto2), ",", -1, (CompareMethod.Binary))) = 1 Then
-                        If StampaChar.LastIndexOf(",") = StampaChar.Length - 2 Then
+                        If Netto2.ToString.LastIndexOf(",") = Netto2.ToString.Length - 2 Then
                             posizioneVerticale = 10
                             stringa = "0"
                         Else
@@ -279,7 +279,7 @@ Partial Public Class VisualFatturaR
                     oKFIVA2 = Math.Round(oKFIVA2, 2, MidpointRounding.AwayFromZero)
                     StampaChar = oKFIVA2.ToString.Substring(0, oKFIVA2.ToString.IndexOf(",") + 2)
                     If UBound(Split((oKFIVA2), ",", -1, (CompareMethod.Binary))) = 1 Then
-                        If StampaChar.LastIndexOf(",") = StampaChar.Length - 2 Then
+                        If oKFIVA2.ToString.LastIndexOf(",") = oKFIVA2.ToString.Length - 2 Then
                             posizioneVerticale = 10
                             stringa = "0"
                         Else
@@ -299,7 +299,7 @@ Partial Public Class VisualFatturaR
                     '****IVA 3
                     StampaChar = Netto3.ToString.Substring(0, Netto3.ToString.IndexOf(",") + 2)
                     If UBound(Split((Netto3), ",", -1, (CompareMethod.Binary))) = 1 Then
-                        If StampaChar.LastIndexOf(",") = StampaChar.Length - 2 Then
+                        If Netto3.ToString.LastIndexOf(",") = Netto3.ToString.Length - 2 Then
                             posizioneVerticale = 10
                             stringa = "0"
                         Else
@@ -321,7 +321,7 @@ Partial Public Class VisualFatturaR
                     oKFIVA3 = Math.Round(oKFIVA3, 2, MidpointRounding.AwayFromZero)
                     StampaChar = oKFIVA3.ToString.Substring(0, oKFIVA3.ToString.IndexOf(",") + 2)
                     If UBound(Split((oKFIVA3), ",", -1, (CompareMethod.Binary))) = 1 Then
-                        If StampaChar.LastIndexOf(",") = StampaChar.Length - 2 Then
+                        If oKFIVA3.ToString.LastIndexOf(",") = oKFIVA3.ToString.Length - 2 Then
                             posizioneVerticale = 10
                             stringa = "0"
                         Else
@@ -342,7 +342,7 @@ Partial Public Class VisualFatturaR
                     '***********IVA4**********
                     StampaChar = Netto4.ToString.Substring(0, Netto4.ToString.IndexOf(",") + 2)
                     If UBound(Split((StampaChar), ",", -1, (CompareMethod.Binary))) = 1 Then
-                        If StampaChar.LastIndexOf(",") = StampaChar.Length - 2 Then
+                        If Netto4.ToString.LastIndexOf(",") = Netto4.ToString.Length - 2 Then
                             posizioneVerticale = 10
                             stringa = "0"
                         Else
@@ -366,7 +366,7 @@ Partial Public Class VisualFatturaR
                     oKFIVA4 = Math.Round(oKFIVA4, 2, MidpointRounding.AwayFromZero)
                     StampaChar = oKFIVA4.ToString.Substring(0, oKFIVA4.ToString.IndexOf(",") + 2)
                     If UBound(Split((oKFIVA4), ",", -1, (CompareMethod.Binary))) = 1 Then
-                        If StampaChar.LastIndexOf(",") = StampaChar.Length - 2 Then
+                        If oKFIVA4.ToString.LastIndexOf(",") = oKFIVA4.ToString.Length - 2 Then
                             posizioneVerticale = 10
                             stringa = "0"
                         Else
@@ -391,7 +391,7 @@ Partial Public Class VisualFatturaR
             TotNetto = TotIVA1 + TotIVA2 + TotIVA3 + TotIVA4
             StampaChar = TotNetto.ToString.Substring(0, TotNetto.ToString.IndexOf(",") + 2)
             If UBound(Split((TotNetto), ",", -1, (CompareMethod.Binary))) = 1 Then
-                If StampaChar.LastIndexOf(",") = StampaChar.Length - 2 Then
+                If TotNetto.ToString.LastIndexOf(",") = TotNetto.ToString.Length - 2 Then
                     posizioneVerticale = 10
                     stringa = "0"
                 Else
@@ -412,7 +412,7 @@ Partial Public Class VisualFatturaR
             TotaleImballo = Netto1 + Netto2 + Netto3 + Netto4
             TotaleImballoSTR = TotaleImballo.ToString.Substring(0, TotaleImballo.ToString.IndexOf(",") + 2)
             If UBound(Split((TotaleImballo), ",", -1, (CompareMethod.Binary))) = 1 Then
-                If TotaleImballoSTR.LastIndexOf(",") = TotaleImballoSTR.Length - 2 Then
+                If TotaleImballo.ToString.LastIndexOf(",") = TotaleImballo.ToString.Length - 2 Then
                     posizioneVerticale = 10
                     stringa = "0"
                 Else
@@ -435,9 +435,9 @@ Partial Public Class VisualFatturaR
             ' cell-7 total of 100 and charges of 10, 20 and 0 give 930.
             TotaleFatture = TotaleImballo - TotNetto + (TextBox15.Text * 1) + (TextBox16.Text * 1) + (TextBox17.Text * 1)
 
-            TotaleFattureSTR = TotaleFatture.ToString.Substring(0, TotaleFattureSTR.ToString.IndexOf(",") + 2)
+            TotaleFattureSTR = TotaleFatture.ToString.Substring(0, TotaleFatture.ToString.IndexOf(",") + 2)
             If UBound(Split((TotaleFatture), ",", -1, (CompareMethod.Binary))) = 1 Then
-                If TotaleFattureSTR.LastIndexOf(",") = TotaleFattureSTR.Length - 2 Then
+                If TotaleFatture.ToString.LastIndexOf(",") = TotaleFatture.ToString.Length - 2 Then
                     posizioneVerticale = 10
                     stringa = "0"
                 Else
@@ -458,7 +458,7 @@ Partial Public Class VisualFatturaR
 
             StampaChar = SCG.ToString.Substring(0, SCG.ToString.IndexOf(",") + 2)
             If UBound(Split((SCG), ",", -1, (CompareMethod.Binary))) = 1 Then
-                If StampaChar.LastIndexOf(",") = StampaChar.Length - 2 Then
+                If SCG.ToString.LastIndexOf(",") = SCG.ToString.Length - 2 Then
                     posizioneVerticale = 10
                     stringa = "0"
                 Else
