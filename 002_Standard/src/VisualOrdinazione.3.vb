@@ -261,7 +261,7 @@ Partial Public Class VisualOrdinazione
                     sctIVA1 = IvaTot1.ToString.Substring(0, IvaTot1.ToString.IndexOf(",") + 2)
 
                     If UBound(Split(IvaTot1, ",")) = 1 Then
-                        If sctIVA1.LastIndexOf(",") = sctIVA1.Length - 2 Then
+                        If IvaTot1.ToString.LastIndexOf(",") = IvaTot1.ToString.Length - 2 Then
                             dd = 10
                             SS = "0"
                         ElseIf sctIVA1.LastIndexOf(",") = sctIVA1.Length - 1 Then
@@ -289,7 +289,7 @@ Partial Public Class VisualOrdinazione
                     sctIVA2 = IvaTot2.ToString.Substring(0, IvaTot2.ToString.IndexOf(",") + 2)
 
                     If UBound(Split(IvaTot2, ",")) = 1 Then
-                        If sctIVA2.LastIndexOf(",") = sctIVA2.Length - 2 Then
+                        If IvaTot2.ToString.LastIndexOf(",") = IvaTot2.ToString.Length - 2 Then
                             dd = 10
                             SS = "0"
                         ElseIf sctIVA2.LastIndexOf(",") = sctIVA2.Length - 1 Then
@@ -313,7 +313,7 @@ Partial Public Class VisualOrdinazione
 
 
                     If UBound(Split(importovatC2, ",")) = 1 Then
-                        If sctIVA22.LastIndexOf(",") = sctIVA22.Length - 2 Then
+                        If importovatC2.ToString.LastIndexOf(",") = importovatC2.ToString.Length - 2 Then
                             dd = 10
                             SS = "0"
                         ElseIf sctIVA22.LastIndexOf(",") = sctIVA22.Length - 1 Then
@@ -332,7 +332,7 @@ Partial Public Class VisualOrdinazione
                     sctIVA3 = IvaTot3.ToString.Substring(0, IvaTot3.ToString.IndexOf(",") + 2)
 
                     If UBound(Split(IvaTot3, ",")) = 1 Then
-                        If sctIVA3.LastIndexOf(",") = sctIVA3.Length - 2 Then
+                        If IvaTot3.ToString.LastIndexOf(",") = IvaTot3.ToString.Length - 2 Then
                             dd = 10
                             SS = "0"
                         ElseIf sctIVA3.LastIndexOf(",") = sctIVA3.Length - 1 Then
@@ -354,7 +354,7 @@ Partial Public Class VisualOrdinazione
 
 
                     If UBound(Split(importovatC3, ",")) = 1 Then
-                        If sctIVA33.LastIndexOf(",") = sctIVA33.Length - 2 Then
+                        If importovatC3.ToString.LastIndexOf(",") = importovatC3.ToString.Length - 2 Then
                             dd = 10
                             SS = "0"
                         ElseIf sctIVA33.LastIndexOf(",") = sctIVA33.Length - 1 Then
@@ -373,7 +373,7 @@ Partial Public Class VisualOrdinazione
                     sctIVA4 = IvaTot4.ToString.Substring(0, IvaTot4.ToString.IndexOf(",") + 2)
 
                     If UBound(Split(sctIVA4, ",")) = 1 Then
-                        If sctIVA4.LastIndexOf(",") = sctIVA4.Length - 2 Then
+                        If IvaTot4.ToString.LastIndexOf(",") = IvaTot4.ToString.Length - 2 Then
                             dd = 10
                             SS = "0"
                         ElseIf sctIVA4.LastIndexOf(",") = sctIVA4.Length - 1 Then
@@ -395,7 +395,7 @@ Partial Public Class VisualOrdinazione
 
 
                     If UBound(Split(importovatC4, ",")) = 1 Then
-                        If sctIVA44.LastIndexOf(",") = sctIVA44.Length - 2 Then
+                        If importovatC4.ToString.LastIndexOf(",") = importovatC4.ToString.Length - 2 Then
                             dd = 10
                             SS = "0"
                         ElseIf sctIVA44.LastIndexOf(",") = sctIVA44.Length - 1 Then
@@ -419,7 +419,7 @@ Partial Public Class VisualOrdinazione
             Dim LC As String = TOTALONE.ToString.Substring(0, TOTALONE.ToString.IndexOf(",") + 2)
 
             If UBound(Split(TOTALONE, ",")) = 1 Then
-                If LC.LastIndexOf(",") = LC.Length - 2 Then
+                If TOTALONE.ToString.LastIndexOf(",") = TOTALONE.ToString.Length - 2 Then
                     dd = 10
                     SS = "0"
                 ElseIf LC.LastIndexOf(",") = LC.Length - 1 Then
@@ -438,7 +438,7 @@ Partial Public Class VisualOrdinazione
             TOTALONE2 = IvaTot1 + IvaTot2 + IvaTot3 + IvaTot4
             script22 = TOTALONE2.ToString.Substring(0, TOTALONE2.ToString.IndexOf(",") + 2)
             If UBound(Split(TOTALONE2, ",")) = 1 Then
-                If script22.LastIndexOf(",") = script22.Length - 2 Then
+                If TOTALONE2.ToString.LastIndexOf(",") = TOTALONE2.ToString.Length - 2 Then
                     dd = 10
                     SS = "0"
                 ElseIf script22.LastIndexOf(",") = script22.Length - 1 Then
@@ -456,9 +456,9 @@ Partial Public Class VisualOrdinazione
             ' Multiplying by 1 converts the text using the current culture. Empty or non-numeric
             ' text raises an error and jumps to LABEL22, and the rest of the page is not drawn.
             TOTALONE3 = (TOTALONE2 - TOTALONE) + TextBox15.Text * 1 + TextBox16.Text * 1 + TextBox17.Text * 1
-            Script223 = TOTALONE3.ToString.Substring(0, Script223.ToString.IndexOf(",") + 2)
+            Script223 = TOTALONE3.ToString.Substring(0, TOTALONE3.ToString.IndexOf(",") + 2)
             If UBound(Split(TOTALONE3, ",")) = 1 Then
-                If Script223.LastIndexOf(",") = Script223.Length - 2 Then
+                If TOTALONE3.ToString.LastIndexOf(",") = TOTALONE3.ToString.Length - 2 Then
                     dd = 10
                     SS = "0"
                 ElseIf Script223.LastIndexOf(",") = Script223.Length - 1 Then
@@ -478,7 +478,7 @@ Partial Public Class VisualOrdinazione
             tot8 = importovatC1 + importovatC2 + importovatC3 + importovatC4
             sctt3 = tot8.ToString.Substring(0, tot8.ToString.IndexOf(",") + 2)
             If UBound(Split(tot8, ",")) = 1 Then
-                If sctt3.LastIndexOf(",") = sctt3.Length - 2 Then
+                If tot8.ToString.LastIndexOf(",") = tot8.ToString.Length - 2 Then
                     dd = 10
                     SS = "0"
                 ElseIf sctt3.LastIndexOf(",") = sctt3.Length - 1 Then
