@@ -328,9 +328,7 @@ L0:
 
 
             PL = ((((myReader4(4) * myReader4(5)) - myReader4(7))) + (((((myReader4(4) * myReader4(5)) - myReader4(7))) * myReader4(6))))
-            ' Int truncates downward, so an amount such as 0,50 counts as zero and takes the Else
-            ' branch.
-            If Not Int(DataGridView1.Rows(i).Cells(7).Value) = 0 Then
+            If Not CDbl(DataGridView1.Rows(i).Cells(7).Value) = 0 Then
 
                 Dim PLIVATO As Double = CST
                 Dim PSCONTATO As Double = CDbl(DataGridView1.Rows(i).Cells(7).Value)
@@ -351,7 +349,7 @@ L0:
 
                 Dim PerSconto As Integer = SCR_PERC * 100
                 ' Rounding happens before multiplying by cell 1. Example: CST 10, PerSconto 22,
-                ' cell 7 0,5, cell 1 2 gives (10 + 2,2 - 0,5) * 2 = 23,4.
+                ' cell 7 0, cell 1 2 gives (10 + 2,2) * 2 = 24,4.
                 DataGridView1.Rows(i).Cells(8).Value = Math.Round(((CST + (CST * (PerSconto / 100))) - DataGridView1.Rows(i).Cells(7).Value), 2, MidpointRounding.AwayFromZero) * DataGridView1.Rows(i).Cells(1).Value
 
             End If
