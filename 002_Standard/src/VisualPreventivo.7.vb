@@ -271,9 +271,7 @@ ERR_Handler:
             DataGridView1.Rows(i).Cells(7).Value = DR1(7)
             FA = DR1(4) * DR1(5) - DR1(7) + (DR1(4) * DR1(5) - DR1(7)) * DR1(6)
 
-            ' Int floors, so a cell 7 value of 0.50 counts as zero and takes the per-unit branch,
-            ' while −0.50 floors to −1 and takes the line-total branch.
-            If Int(DataGridView1.Rows(i).Cells(7).Value) <> 0 Then
+            If CDbl(DataGridView1.Rows(i).Cells(7).Value) <> 0 Then
                 Dim unitacontabim1 As Double = FA2
                 Dim contabimpcosto As Double = DataGridView1.Rows(i).Cells(7).Value
                 Dim contabimtipoquanti As Double = DataGridView1.Rows(i).Cells(1).Value
@@ -290,10 +288,8 @@ ERR_Handler:
                 DataGridView1.Rows(i).Cells(8).Value = contabimcostosenzaconzed
             Else
                 Dim percentualesconto1 As Integer = percentualesconto * 100
-                ' Here cell 7 is taken off each unit before multiplying, and rounding happens
-                ' before the quantity is applied. Example: unit 10, rate 0, cell 7 = 0.5 and
-                ' quantity 2 give (10 − 0.5) × 2 = 19, where the other branch's formula would give
-                ' 19.5.
+                ' Here cell 7 is zero, and rounding happens before the quantity is applied.
+                ' Example: unit 10, rate 0 and quantity 2 give 10 × 2 = 20.
                 DataGridView1.Rows(i).Cells(8).Value = Math.Round((FA2 + FA2 * (percentualesconto1 / 100)) - DataGridView1.Rows(i).Cells(7).Value, 2, MidpointRounding.AwayFromZero) * DataGridView1.Rows(i).Cells(1).Value
             End If
 
