@@ -235,7 +235,7 @@ Partial Public Class VisualRicevutaFiscale
                     ' appended and the text shifts 10 to the right. With no comma, ",00" is
                     ' appended.
                     If UBound(Split(somma20, ",")) = 1 Then
-                        If iva.LastIndexOf(",") = iva.Length - 2 Then
+                        If somma20.ToString.LastIndexOf(",") = somma20.ToString.Length - 2 Then
                             iX = 10
                             sign = "0"
                         ElseIf iva.LastIndexOf(",") = iva.Length - 1 Then
@@ -259,7 +259,7 @@ Partial Public Class VisualRicevutaFiscale
 
                     iva1 = somma1.ToString.Substring(0, somma1.ToString.IndexOf(",") + 2)
                     If UBound(Split(somma1, ",")) = 1 Then
-                        If iva1.LastIndexOf(",") = iva1.Length - 2 Then
+                        If somma1.ToString.LastIndexOf(",") = somma1.ToString.Length - 2 Then
                             iX = 10
                             sign = "0"
                         ElseIf iva1.LastIndexOf(",") = iva1.Length - 1 Then
@@ -283,7 +283,7 @@ Partial Public Class VisualRicevutaFiscale
                     imponib1 = Math.Round(imponib1, 2, MidpointRounding.AwayFromZero)
                     ifiva1 = imponib1.ToString.Substring(0, imponib1.ToString.IndexOf(",") + 2)
                     If UBound(Split(imponib1, ",")) = 1 Then
-                        If ifiva1.LastIndexOf(",") = ifiva1.Length - 2 Then
+                        If imponib1.ToString.LastIndexOf(",") = imponib1.ToString.Length - 2 Then
                             iX = 10
                             sign = "0"
                         ElseIf ifiva1.LastIndexOf(",") = ifiva1.Length - 1 Then
@@ -300,7 +300,7 @@ Partial Public Class VisualRicevutaFiscale
 
                     iva2 = somma2.ToString.Substring(0, somma2.ToString.IndexOf(",") + 2)
                     If UBound(Split(somma2, ",")) = 1 Then
-                        If iva2.LastIndexOf(",") = iva2.Length - 2 Then
+                        If somma2.ToString.LastIndexOf(",") = somma2.ToString.Length - 2 Then
                             iX = 10
                             sign = "0"
                         ElseIf iva2.LastIndexOf(",") = iva2.Length - 1 Then
@@ -319,7 +319,7 @@ Partial Public Class VisualRicevutaFiscale
                     imponib2 = Math.Round(imponib2, 2, MidpointRounding.AwayFromZero)
                     ifiva2 = imponib2.ToString.Substring(0, imponib2.ToString.IndexOf(",") + 2)
                     If UBound(Split(imponib2, ",")) = 1 Then
-                        If ifiva2.LastIndexOf(",") = ifiva2.Length - 2 Then
+                        If imponib2.ToString.LastIndexOf(",") = imponib2.ToString.Length - 2 Then
                             iX = 10
                             sign = "0"
                         ElseIf ifiva2.LastIndexOf(",") = ifiva2.Length - 1 Then
@@ -336,7 +336,7 @@ Partial Public Class VisualRicevutaFiscale
 
                     iva3 = somma3.ToString.Substring(0, somma3.ToString.IndexOf(",") + 2)
                     If UBound(Split(iva3, ",")) = 1 Then
-                        If iva3.LastIndexOf(",") = iva3.Length - 2 Then
+                        If somma3.ToString.LastIndexOf(",") = somma3.ToString.Length - 2 Then
                             iX = 10
                             sign = "0"
                         ElseIf iva3.LastIndexOf(",") = iva3.Length - 1 Then
@@ -356,7 +356,7 @@ Partial Public Class VisualRicevutaFiscale
                     imponib3 = Math.Round(imponib3, 2, MidpointRounding.AwayFromZero)
                     ifiva3 = imponib3.ToString.Substring(0, imponib3.ToString.IndexOf(",") + 2)
                     If UBound(Split(imponib3, ",")) = 1 Then
-                        If ifiva3.LastIndexOf(",") = ifiva3.Length - 2 Then
+                        If imponib3.ToString.LastIndexOf(",") = imponib3.ToString.Length - 2 Then
                             iX = 10
                             sign = "0"
                         ElseIf ifiva3.LastIndexOf(",") = ifiva3.Length - 1 Then
@@ -377,7 +377,7 @@ Partial Public Class VisualRicevutaFiscale
             sottot = sottot20 + sottot1 + sottot2 + sottot3
             sottotS = sottot.ToString.Substring(0, sottot.ToString.IndexOf(",") + 2)
             If UBound(Split(sottot, ",")) = 1 Then
-                If sottotS.LastIndexOf(",") = sottotS.Length - 2 Then
+                If sottot.ToString.LastIndexOf(",") = sottot.ToString.Length - 2 Then
                     iX = 10
                     sign = "0"
                 ElseIf sottotS.LastIndexOf(",") = sottotS.Length - 1 Then
@@ -395,7 +395,7 @@ Partial Public Class VisualRicevutaFiscale
             totSomme = somma20 + somma1 + somma2 + somma3
             Totale = totSomme.ToString.Substring(0, totSomme.ToString.IndexOf(",") + 2)
             If UBound(Split(totSomme, ",")) = 1 Then
-                If Totale.LastIndexOf(",") = Totale.Length - 2 Then
+                If totSomme.ToString.LastIndexOf(",") = totSomme.ToString.Length - 2 Then
                     iX = 10
                     sign = "0"
                 ElseIf Totale.LastIndexOf(",") = Totale.Length - 1 Then
@@ -413,9 +413,9 @@ Partial Public Class VisualRicevutaFiscale
             '-------------------------------------------------------------------
 
             totGen = totSomme - sottot + CDbl(TextBox15.Text * 1) + CDbl(TextBox16.Text * 1) + CDbl(TextBox17.Text * 1)
-            Totale2 = totGen.ToString.Substring(0, Totale2.ToString.IndexOf(",") + 2)
+            Totale2 = totGen.ToString.Substring(0, totGen.ToString.IndexOf(",") + 2)
             If UBound(Split(totGen, ",")) = 1 Then
-                If Totale2.LastIndexOf(",") = Totale2.Length - 2 Then
+                If totGen.ToString.LastIndexOf(",") = totGen.ToString.Length - 2 Then
                     iX = 10
                     sign = "0"
                 ElseIf Totale2.LastIndexOf(",") = Totale2.Length - 1 Then
@@ -433,7 +433,7 @@ Partial Public Class VisualRicevutaFiscale
             ivaT = imponib20 + imponib1 + imponib2 + imponib3
             TotaleIva = ivaT.ToString.Substring(0, ivaT.ToString.IndexOf(",") + 2)
             If UBound(Split(ivaT, ",")) = 1 Then
-                If TotaleIva.LastIndexOf(",") = TotaleIva.Length - 2 Then
+                If ivaT.ToString.LastIndexOf(",") = ivaT.ToString.Length - 2 Then
                     iX = 10
                     sign = "0"
                 ElseIf TotaleIva.LastIndexOf(",") = TotaleIva.Length - 1 Then
