@@ -255,7 +255,7 @@ Partial Public Class VisualRicevutaFiscale
                     ' only sets the x position.
                     STRUM1 = iva1.ToString.Substring(0, iva1.ToString.IndexOf(",") + 2)
                     If UBound(Split(iva1, ",")) = 1 Then
-                        If STRUM1.LastIndexOf(",") = STRUM1.Length - 2 Then
+                        If iva1.ToString.LastIndexOf(",") = iva1.ToString.Length - 2 Then
                             NonSbarro = 10
                             testo = "0"
                         ElseIf STRUM1.LastIndexOf(",") = STRUM1.Length - 1 Then
@@ -280,7 +280,7 @@ Partial Public Class VisualRicevutaFiscale
                     Dim STRUMIMP As String = FV10.ToString.Substring(0, FV10.ToString.IndexOf(",") + 2)
 
                     If UBound(Split(FV10, ",")) = 1 Then
-                        If STRUMIMP.LastIndexOf(",") = STRUMIMP.Length - 2 Then
+                        If FV10.ToString.LastIndexOf(",") = FV10.ToString.Length - 2 Then
                             NonSbarro = 10
                             testo = "0"
                         ElseIf STRUMIMP.LastIndexOf(",") = STRUMIMP.Length - 1 Then
@@ -304,7 +304,7 @@ Partial Public Class VisualRicevutaFiscale
                     FV10IVA = Math.Round(FV10IVA, 2, MidpointRounding.AwayFromZero)
                     Dim STRUMIVA As String = FV10IVA.ToString.Substring(0, FV10IVA.ToString.IndexOf(",") + 2)
                     If UBound(Split(FV10IVA, ",")) = 1 Then
-                        If STRUMIVA.LastIndexOf(",") = STRUMIVA.Length - 2 Then
+                        If FV10IVA.ToString.LastIndexOf(",") = FV10IVA.ToString.Length - 2 Then
                             NonSbarro = 10
                             testo = "0"
                         ElseIf STRUMIVA.LastIndexOf(",") = STRUMIVA.Length - 1 Then
@@ -322,7 +322,7 @@ Partial Public Class VisualRicevutaFiscale
                     STRUMIMP = FV4.ToString.Substring(0, FV4.ToString.IndexOf(",") + 2)
 
                     If UBound(Split(FV4, ",")) = 1 Then
-                        If STRUMIMP.LastIndexOf(",") = STRUMIMP.Length - 2 Then
+                        If FV4.ToString.LastIndexOf(",") = FV4.ToString.Length - 2 Then
                             NonSbarro = 10
                             testo = "0"
                         ElseIf STRUMIMP.LastIndexOf(",") = STRUMIMP.Length - 1 Then
@@ -344,7 +344,7 @@ Partial Public Class VisualRicevutaFiscale
 
                     STRUMIVA = FV4IVA.ToString.Substring(0, FV4IVA.ToString.IndexOf(",") + 2)
                     If UBound(Split(FV4IVA, ",")) = 1 Then
-                        If STRUMIVA.LastIndexOf(",") = STRUMIVA.Length - 2 Then
+                        If FV4IVA.ToString.LastIndexOf(",") = FV4IVA.ToString.Length - 2 Then
                             NonSbarro = 10
                             testo = "0"
                         ElseIf STRUMIVA.LastIndexOf(",") = STRUMIVA.Length - 1 Then
@@ -362,7 +362,7 @@ Partial Public Class VisualRicevutaFiscale
                     STRUMIMP = FV20.ToString.Substring(0, FV20.ToString.IndexOf(",") + 2)
 
                     If UBound(Split(STRUMIMP, ",")) = 1 Then
-                        If STRUMIMP.LastIndexOf(",") = STRUMIMP.Length - 2 Then
+                        If FV20.ToString.LastIndexOf(",") = FV20.ToString.Length - 2 Then
                             NonSbarro = 10
                             testo = "0"
                         ElseIf STRUMIMP.LastIndexOf(",") = STRUMIMP.Length - 1 Then
@@ -384,7 +384,7 @@ Partial Public Class VisualRicevutaFiscale
 
                     STRUMIVA = FV20IVA.ToString.Substring(0, FV20IVA.ToString.IndexOf(",") + 2)
                     If UBound(Split(FV20IVA, ",")) = 1 Then
-                        If STRUMIVA.LastIndexOf(",") = STRUMIVA.Length - 2 Then
+                        If FV20IVA.ToString.LastIndexOf(",") = FV20IVA.ToString.Length - 2 Then
                             NonSbarro = 10
                             testo = "0"
                         ElseIf STRUMIVA.LastIndexOf(",") = STRUMIVA.Length - 1 Then
@@ -407,7 +407,7 @@ Partial Public Class VisualRicevutaFiscale
             Dim STRUM99 As String
             STRUM99 = ivasomme.ToString.Substring(0, ivasomme.ToString.IndexOf(",") + 2)
             If UBound(Split(ivasomme, ",")) = 1 Then
-                If STRUM99.LastIndexOf(",") = STRUM99.Length - 2 Then
+                If ivasomme.ToString.LastIndexOf(",") = ivasomme.ToString.Length - 2 Then
                     NonSbarro = 10
                     testo = "0"
                 ElseIf STRUM99.LastIndexOf(",") = STRUM99.Length - 1 Then
@@ -428,7 +428,7 @@ Partial Public Class VisualRicevutaFiscale
             STRUM = somma1.ToString.Substring(0, somma1.ToString.IndexOf(",") + 2)
 
             If UBound(Split(somma1, ",")) = 1 Then
-                If STRUM.LastIndexOf(",") = STRUM.Length - 2 Then
+                If somma1.ToString.LastIndexOf(",") = somma1.ToString.Length - 2 Then
                     NonSbarro = 10
                     testo = "0"
                 ElseIf STRUM.LastIndexOf(",") = STRUM.Length - 1 Then
@@ -447,10 +447,10 @@ Partial Public Class VisualRicevutaFiscale
             ' The "* 1" forces the three text boxes to numbers. An empty or non-numeric box
             ' throws, and the totals stop at ImageDati.
             Dim Sommatot As Double = somma1 - ivasomme + TextBox15.Text * 1 + TextBox16.Text * 1 + TextBox17.Text * 1
-            Spliting = Sommatot.ToString.Substring(0, Spliting.ToString.IndexOf(",") + 2)
+            Spliting = Sommatot.ToString.Substring(0, Sommatot.ToString.IndexOf(",") + 2)
 
             If UBound(Split(Sommatot, ",")) = 1 Then
-                If Spliting.LastIndexOf(",") = Spliting.Length - 2 Then
+                If Sommatot.ToString.LastIndexOf(",") = Sommatot.ToString.Length - 2 Then
                     NonSbarro = 10
                     testo = "0"
                 ElseIf Spliting.LastIndexOf(",") = Spliting.Length - 1 Then
@@ -471,7 +471,7 @@ Partial Public Class VisualRicevutaFiscale
             Dim STRUM4 As String = SommaIVA.ToString.Substring(0, SommaIVA.ToString.IndexOf(",") + 2)
 
             If UBound(Split(SommaIVA, ",")) = 1 Then
-                If STRUM4.LastIndexOf(",") = STRUM4.Length - 2 Then
+                If SommaIVA.ToString.LastIndexOf(",") = SommaIVA.ToString.Length - 2 Then
                     NonSbarro = 10
                     testo = "0"
                 ElseIf STRUM4.LastIndexOf(",") = STRUM4.Length - 1 Then
