@@ -305,10 +305,7 @@ GESTIONE_ERRORE: '------ INIZIO GESTIONE EVENTUALI ERRORI > VIS FORM NON TRADOTT
 
                 lddP = CDbl(objDataReader22(4) * objDataReader22(5) - objDataReader22(7) + (objDataReader22(4) * objDataReader22(5) - objDataReader22(7)) * objDataReader22(6))
 
-                ' Int drops the fraction, so a discount from 0 up to but not including 1 takes the
-                ' Else branch, where the discount is subtracted from each unit before multiplying
-                ' by the quantity.
-                If Int(DataGridView1.Rows(p).Cells(7).Value) <> 0 Then
+                If CDbl(DataGridView1.Rows(p).Cells(7).Value) <> 0 Then
                     lddJ = lddN
                     lddC = CDbl(DataGridView1.Rows(p).Cells(7).Value)
                     lddN = CDbl(DataGridView1.Rows(p).Cells(1).Value)
