@@ -402,7 +402,7 @@ PrintDocument1.PrintPage
                     ' s3 is used only to size the X offset; the printed text is imponib1 itself
                     ' plus the suffix x.
                     If UBound(Split(imponib1, ",")) = 1 Then
-                        If s3.LastIndexOf(",") = s3.Length - 2 Then
+                        If imponib1.ToString.LastIndexOf(",") = imponib1.ToString.Length - 2 Then
                             S = 10
                             x = "0"
                         ElseIf s3.LastIndexOf(",") = s3.Length - 1 Then
@@ -432,7 +432,7 @@ PrintDocument1.PrintPage
                     iva1 = Math.Round(iva1, 2, MidpointRounding.AwayFromZero)
                     S1 = iva1.ToString.Substring(0, iva1.ToString.IndexOf(",") + 2)
                     If UBound(Split(iva1, ",")) = 1 Then
-                        If S1.LastIndexOf(",") = S1.Length - 2 Then
+                        If iva1.ToString.LastIndexOf(",") = iva1.ToString.Length - 2 Then
                             S = 10
                             x = "0"
                         ElseIf S1.LastIndexOf(",") = S1.Length - 1 Then
@@ -453,7 +453,7 @@ PrintDocument1.PrintPage
                     '---------------------------------------
                     ig = imponib2.ToString.Substring(0, imponib2.ToString.IndexOf(",") + 2)
                     If UBound(Split(imponib2, ",")) = 1 Then
-                        If ig.LastIndexOf(",") = ig.Length - 2 Then
+                        If imponib2.ToString.LastIndexOf(",") = imponib2.ToString.Length - 2 Then
                             S = 10
                             x = "0"
                         ElseIf ig.LastIndexOf(",") = ig.Length - 1 Then
@@ -475,7 +475,7 @@ PrintDocument1.PrintPage
                     iva2 = Math.Round(iva2, 2, MidpointRounding.AwayFromZero)
                     S1 = iva2.ToString.Substring(0, iva2.ToString.IndexOf(",") + 2)
                     If UBound(Split(iva2, ",")) = 1 Then
-                        If S1.LastIndexOf(",") = S1.Length - 2 Then
+                        If iva2.ToString.LastIndexOf(",") = iva2.ToString.Length - 2 Then
                             S = 10
                             x = "0"
                         ElseIf S1.LastIndexOf(",") = S1.Length - 1 Then
@@ -494,7 +494,7 @@ PrintDocument1.PrintPage
                     '---------------------------------------
                     s3 = imponib3.ToString.Substring(0, imponib3.ToString.IndexOf(",") + 2)
                     If UBound(Split(imponib3, ",")) = 1 Then
-                        If s3.LastIndexOf(",") = s3.Length - 2 Then
+                        If imponib3.ToString.LastIndexOf(",") = imponib3.ToString.Length - 2 Then
                             S = 10
                             x = "0"
                         ElseIf s3.LastIndexOf(",") = s3.Length - 1 Then
@@ -518,7 +518,7 @@ PrintDocument1.PrintPage
                     iva3 = Math.Round(iva3, 2, MidpointRounding.AwayFromZero)
                     s3 = iva3.ToString.Substring(0, iva3.ToString.IndexOf(",") + 2)
                     If UBound(Split(iva3, ",")) = 1 Then
-                        If s3.LastIndexOf(",") = s3.Length - 2 Then
+                        If iva3.ToString.LastIndexOf(",") = iva3.ToString.Length - 2 Then
                             S = 10
                             x = "0"
                         ElseIf s3.LastIndexOf(",") = s3.Length - 1 Then
@@ -537,7 +537,7 @@ PrintDocument1.PrintPage
                     '---------------------------------------
                     s3 = imponib4.ToString.Substring(0, imponib4.ToString.IndexOf(",") + 2)
                     If UBound(Split(s3, ",")) = 1 Then
-                        If s3.LastIndexOf(",") = s3.Length - 2 Then
+                        If imponib4.ToString.LastIndexOf(",") = imponib4.ToString.Length - 2 Then
                             S = 10
                             x = "0"
                         ElseIf s3.LastIndexOf(",") = s3.Length - 1 Then
@@ -559,7 +559,7 @@ PrintDocument1.PrintPage
                     iva4 = Math.Round(iva4, 2, MidpointRounding.AwayFromZero)
                     s3 = iva4.ToString.Substring(0, iva4.ToString.IndexOf(",") + 2)
                     If UBound(Split(iva4, ",")) = 1 Then
-                        If s3.LastIndexOf(",") = s3.Length - 2 Then
+                        If iva4.ToString.LastIndexOf(",") = iva4.ToString.Length - 2 Then
                             S = 10
                             x = "0"
                         ElseIf s3.LastIndexOf(",") = s3.Length - 1 Then
@@ -580,7 +580,7 @@ PrintDocument1.PrintPage
             impSpeseAgg = totImposta1 + totImposta2 + totImposta3 + totImposta4
             S1 = impSpeseAgg.ToString.Substring(0, impSpeseAgg.ToString.IndexOf(",") + 2)
             If UBound(Split(impSpeseAgg, ",")) = 1 Then
-                If S1.LastIndexOf(",") = S1.Length - 2 Then
+                If impSpeseAgg.ToString.LastIndexOf(",") = impSpeseAgg.ToString.Length - 2 Then
                     S = 10
                     x = "0"
                 ElseIf S1.LastIndexOf(",") = S1.Length - 1 Then
@@ -603,7 +603,7 @@ PrintDocument1.PrintPage
             tot0 = imponib1 + imponib2 + imponib3 + imponib4
             cadd0 = tot0.ToString.Substring(0, tot0.ToString.IndexOf(",") + 2)
             If UBound(Split(tot0, ",")) = 1 Then
-                If cadd0.LastIndexOf(",") = cadd0.Length - 2 Then
+                If tot0.ToString.LastIndexOf(",") = tot0.ToString.Length - 2 Then
                     S = 10
                     x = "0"
                 ElseIf cadd0.LastIndexOf(",") = cadd0.Length - 1 Then
@@ -625,9 +625,9 @@ PrintDocument1.PrintPage
             ' deduction boxes: 1000 - 100 + 10 + 20 + 0 = 930. CDbl needs each box to hold a
             ' number in the current culture, so an empty box raises an error and jumps to L0.
             caddNum = (tot0 - impSpeseAgg) + CDbl(TextBox15.Text) * 1 + CDbl(TextBox16.Text) * 1 + CDbl(TextBox17.Text) * 1
-            cadd = caddNum.ToString.Substring(0, cadd.ToString.IndexOf(",") + 2)
+            cadd = caddNum.ToString.Substring(0, caddNum.ToString.IndexOf(",") + 2)
             If UBound(Split(caddNum, ",")) = 1 Then
-                If cadd.LastIndexOf(",") = cadd.Length - 2 Then
+                If caddNum.ToString.LastIndexOf(",") = caddNum.ToString.Length - 2 Then
                     S = 10
                     x = "0"
                 ElseIf cadd.LastIndexOf(",") = cadd.Length - 1 Then
@@ -650,7 +650,7 @@ PrintDocument1.PrintPage
             Dim S2 As String
             S2 = tot2.ToString.Substring(0, tot2.ToString.IndexOf(",") + 2)
             If UBound(Split(tot2, ",")) = 1 Then
-                If S2.LastIndexOf(",") = S2.Length - 2 Then
+                If tot2.ToString.LastIndexOf(",") = tot2.ToString.Length - 2 Then
                     S = 10
                     x = "0"
                 ElseIf S2.LastIndexOf(",") = S2.Length - 1 Then
