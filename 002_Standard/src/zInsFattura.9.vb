@@ -289,7 +289,7 @@ Partial Public Class zInsFattura
                     'IMPONIBILE AL...
                     arrotto = TOTALEIMPONIBILEIVA1.ToString.Substring(0, TOTALEIMPONIBILEIVA1.ToString.IndexOf(",") + 2)
                     If UBound(Split(TOTALEIMPONIBILEIVA1, ",")) = 1 Then
-                        If arrotto.LastIndexOf(",") = arrotto.Length - 2 Then
+                        If TOTALEIMPONIBILEIVA1.ToString.LastIndexOf(",") = TOTALEIMPONIBILEIVA1.ToString.Length - 2 Then
                             SPAZIO = 10
                             Arrot = "0"
                         ElseIf arrotto.LastIndexOf(",") = arrotto.Length - 1 Then
@@ -316,7 +316,7 @@ Partial Public Class zInsFattura
                     TOTALEIVA1M = Math.Round(TOTALEIVA1M, 2, MidpointRounding.AwayFromZero)
                     Arrot = TOTALEIVA1M.ToString.Substring(0, TOTALEIVA1M.ToString.IndexOf(",") + 2)
                     If UBound(Split(TOTALEIVA1M, ",")) = 1 Then
-                        If Arrot.LastIndexOf(",") = Arrot.Length - 2 Then
+                        If TOTALEIVA1M.ToString.LastIndexOf(",") = TOTALEIVA1M.ToString.Length - 2 Then
                             SPAZIO = 10
                             importo = "0"
                         ElseIf Arrot.LastIndexOf(",") = Arrot.Length - 1 Then
@@ -333,7 +333,7 @@ Partial Public Class zInsFattura
                     'IMPONIBILE AL...
                     arrotto = TOTALEIMPONIBILEIVA2.ToString.Substring(0, TOTALEIMPONIBILEIVA2.ToString.IndexOf(",") + 2)
                     If UBound(Split(TOTALEIMPONIBILEIVA2, ",")) = 1 Then
-                        If arrotto.LastIndexOf(",") = arrotto.Length - 2 Then
+                        If TOTALEIMPONIBILEIVA2.ToString.LastIndexOf(",") = TOTALEIMPONIBILEIVA2.ToString.Length - 2 Then
                             SPAZIO = 10
                             Arrot = "0"
                         ElseIf arrotto.LastIndexOf(",") = arrotto.Length - 1 Then
@@ -353,7 +353,7 @@ Partial Public Class zInsFattura
                     TOTALEIVA2M = Math.Round(TOTALEIVA2M, 2, MidpointRounding.AwayFromZero)
                     Arrot = TOTALEIVA2M.ToString.Substring(0, TOTALEIVA2M.ToString.IndexOf(",") + 2)
                     If UBound(Split(TOTALEIVA2M, ",")) = 1 Then
-                        If Arrot.LastIndexOf(",") = Arrot.Length - 2 Then
+                        If TOTALEIVA2M.ToString.LastIndexOf(",") = TOTALEIVA2M.ToString.Length - 2 Then
                             SPAZIO = 10
                             importo = "0"
                         ElseIf Arrot.LastIndexOf(",") = Arrot.Length - 1 Then
@@ -370,7 +370,7 @@ Partial Public Class zInsFattura
                     ' IMPONIBILE AL...
                     arrotto = TOTALEIMPONIBILEIVA3.ToString.Substring(0, TOTALEIMPONIBILEIVA3.ToString.IndexOf(",") + 2)
                     If UBound(Split(TOTALEIMPONIBILEIVA3, ",")) = 1 Then
-                        If arrotto.LastIndexOf(",") = arrotto.Length - 2 Then
+                        If TOTALEIMPONIBILEIVA3.ToString.LastIndexOf(",") = TOTALEIMPONIBILEIVA3.ToString.Length - 2 Then
                             SPAZIO = 10
                             Arrot = "0"
                         ElseIf arrotto.LastIndexOf(",") = arrotto.Length - 1 Then
@@ -390,7 +390,7 @@ Partial Public Class zInsFattura
                     TOTALEIVA3M = Math.Round(TOTALEIVA3M, 2, MidpointRounding.AwayFromZero)
                     Arrot = TOTALEIVA3M.ToString.Substring(0, TOTALEIVA3M.ToString.IndexOf(",") + 2)
                     If UBound(Split(TOTALEIVA3M, ",")) = 1 Then
-                        If Arrot.LastIndexOf(",") = Arrot.Length - 2 Then
+                        If TOTALEIVA3M.ToString.LastIndexOf(",") = TOTALEIVA3M.ToString.Length - 2 Then
                             SPAZIO = 10
                             importo = "0"
                         ElseIf Arrot.LastIndexOf(",") = Arrot.Length - 1 Then
@@ -407,7 +407,7 @@ Partial Public Class zInsFattura
                     ' ''''' IMPONIBILE AL...
                     arrotto = TOTALEIMPONIBILEIVA4.ToString.Substring(0, TOTALEIMPONIBILEIVA4.ToString.IndexOf(",") + 2)
                     If UBound(Split(arrotto, ",")) = 1 Then
-                        If arrotto.LastIndexOf(",") = arrotto.Length - 2 Then
+                        If TOTALEIMPONIBILEIVA4.ToString.LastIndexOf(",") = TOTALEIMPONIBILEIVA4.ToString.Length - 2 Then
                             SPAZIO = 10
                             Arrot = "0"
                         ElseIf arrotto.LastIndexOf(",") = arrotto.Length - 1 Then
@@ -427,7 +427,7 @@ Partial Public Class zInsFattura
                     TOTALEIVA4M = Math.Round(TOTALEIVA4M, 2, MidpointRounding.AwayFromZero)
                     Arrot = TOTALEIVA4M.ToString.Substring(0, TOTALEIVA4M.ToString.IndexOf(",") + 2)
                     If UBound(Split(TOTALEIVA4M, ",")) = 1 Then
-                        If Arrot.LastIndexOf(",") = Arrot.Length - 2 Then
+                        If TOTALEIVA4M.ToString.LastIndexOf(",") = TOTALEIVA4M.ToString.Length - 2 Then
                             SPAZIO = 10
                             importo = "0"
                         ElseIf Arrot.LastIndexOf(",") = Arrot.Length - 1 Then
@@ -448,7 +448,7 @@ Partial Public Class zInsFattura
             TOTALEIVA = TOTALEIVA1 + TOTALEIVA2 + TOTALEIVA3 + TOTALEIVA4
             TOTIVA = TOTALEIVA.ToString.Substring(0, TOTALEIVA.ToString.IndexOf(",") + 2)
             If UBound(Split(TOTALEIVA, ",")) = 1 Then
-                If TOTIVA.LastIndexOf(",") = TOTIVA.Length - 2 Then
+                If TOTALEIVA.ToString.LastIndexOf(",") = TOTALEIVA.ToString.Length - 2 Then
                     SPAZIO = 10
                     importo = "0"
                 ElseIf TOTIVA.LastIndexOf(",") = TOTIVA.Length - 1 Then
@@ -469,7 +469,7 @@ Partial Public Class zInsFattura
             Dim TOTALESCORPORO As String = ""
             TOTALESCORPORO = TOTDOC.ToString.Substring(0, TOTDOC.ToString.IndexOf(",") + 2)
             If UBound(Split(TOTDOC, ",")) = 1 Then
-                If TOTALESCORPORO.LastIndexOf(",") = TOTALESCORPORO.Length - 2 Then
+                If TOTDOC.ToString.LastIndexOf(",") = TOTDOC.ToString.Length - 2 Then
                     SPAZIO = 10
                     importo = "0"
                 ElseIf TOTALESCORPORO.LastIndexOf(",") = TOTALESCORPORO.Length - 1 Then
@@ -489,9 +489,9 @@ Partial Public Class zInsFattura
             ' Margine on the line above is the summed amounts minus the VAT plus the three
             ' ancillary costs. Multiplying by 1 forces each text box to a number, and a blank or
             ' non-numeric box raises an error and jumps to L0.
-            ArrotMargine = Margine.ToString.Substring(0, ArrotMargine.ToString.IndexOf(",") + 2)
+            ArrotMargine = Margine.ToString.Substring(0, Margine.ToString.IndexOf(",") + 2)
             If UBound(Split(Margine, ",")) = 1 Then
-                If ArrotMargine.LastIndexOf(",") = ArrotMargine.Length - 2 Then
+                If Margine.ToString.LastIndexOf(",") = Margine.ToString.Length - 2 Then
                     SPAZIO = 10
                     Arrot = "0"
                 ElseIf ArrotMargine.LastIndexOf(",") = ArrotMargine.Length - 1 Then
@@ -513,7 +513,7 @@ Partial Public Class zInsFattura
             TOTALEDELDOC = TOTALEIVA1M + TOTALEIVA2M + TOTALEIVA3M + TOTALEIVA4M
             arrotto = TOTALEDELDOC.ToString.Substring(0, TOTALEDELDOC.ToString.IndexOf(",") + 2)
             If UBound(Split(TOTALEDELDOC, ",")) = 1 Then
-                If arrotto.LastIndexOf(",") = arrotto.Length - 2 Then
+                If TOTALEDELDOC.ToString.LastIndexOf(",") = TOTALEDELDOC.ToString.Length - 2 Then
                     SPAZIO = 10
                     Arrot = "0"
                 ElseIf arrotto.LastIndexOf(",") = arrotto.Length - 1 Then
