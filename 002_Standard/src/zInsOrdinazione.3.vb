@@ -233,7 +233,7 @@ Partial Public Class zInsOrdinazione
                     ' When the value's text has no comma (a whole number), ",00" is appended and
                     ' no shift is applied.
                     If UBound(Split(Tot0, ",")) = 1 Then
-                        If StringaTot0.LastIndexOf(",") = StringaTot0.Length - 2 Then
+                        If Tot0.ToString.LastIndexOf(",") = Tot0.ToString.Length - 2 Then
                             Bordo = 10 : Stringa = "0"
                         ElseIf StringaTot0.LastIndexOf(",") = StringaTot0.Length - 1 Then
                             Bordo = 20 : Stringa = "00"
@@ -256,7 +256,7 @@ Partial Public Class zInsOrdinazione
 
                     StringaTot1 = Tot1.ToString.Substring(0, Tot1.ToString.IndexOf(",") + 2)
                     If UBound(Split(Tot1, ",")) = 1 Then
-                        If StringaTot1.LastIndexOf(",") = StringaTot1.Length - 2 Then
+                        If Tot1.ToString.LastIndexOf(",") = Tot1.ToString.Length - 2 Then
                             Bordo = 10 : Stringa = "0"
                         ElseIf StringaTot1.LastIndexOf(",") = StringaTot1.Length - 1 Then
                             Bordo = 20 : Stringa = "00"
@@ -278,7 +278,7 @@ Partial Public Class zInsOrdinazione
                     Airiport1 = Math.Round(Airiport1, 2, MidpointRounding.AwayFromZero)
                     StringaIva1 = Airiport1.ToString.Substring(0, Airiport1.ToString.IndexOf(",") + 2)
                     If UBound(Split(Airiport1, ",")) = 1 Then
-                        If StringaIva1.LastIndexOf(",") = StringaIva1.Length - 2 Then
+                        If Airiport1.ToString.LastIndexOf(",") = Airiport1.ToString.Length - 2 Then
                             Bordo = 10 : Stringa = "0"
                         ElseIf StringaIva1.LastIndexOf(",") = StringaIva1.Length - 1 Then
                             Bordo = 20 : Stringa = "00"
@@ -292,7 +292,7 @@ Partial Public Class zInsOrdinazione
 
                     StringaTot2 = Tot2.ToString.Substring(0, Tot2.ToString.IndexOf(",") + 2)
                     If UBound(Split(Tot2, ",")) = 1 Then
-                        If StringaTot2.LastIndexOf(",") = StringaTot2.Length - 2 Then
+                        If Tot2.ToString.LastIndexOf(",") = Tot2.ToString.Length - 2 Then
                             Bordo = 10 : Stringa = "0"
                         ElseIf StringaTot2.LastIndexOf(",") = StringaTot2.Length - 1 Then
                             Bordo = 20 : Stringa = "00"
@@ -310,7 +310,7 @@ Partial Public Class zInsOrdinazione
                     Airiport2 = Math.Round(Airiport2, 2, MidpointRounding.AwayFromZero)
                     StringaIva2 = Airiport2.ToString.Substring(0, Airiport2.ToString.IndexOf(",") + 2)
                     If UBound(Split(Airiport2, ",")) = 1 Then
-                        If StringaIva2.LastIndexOf(",") = StringaIva2.Length - 2 Then
+                        If Airiport2.ToString.LastIndexOf(",") = Airiport2.ToString.Length - 2 Then
                             Bordo = 10 : Stringa = "0"
                         ElseIf StringaIva2.LastIndexOf(",") = StringaIva2.Length - 1 Then
                             Bordo = 20 : Stringa = "00"
@@ -324,7 +324,7 @@ Partial Public Class zInsOrdinazione
 
                     StringaTot3 = Tot3.ToString.Substring(0, Tot3.ToString.IndexOf(",") + 2)
                     If UBound(Split(StringaTot3, ",")) = 1 Then
-                        If StringaTot3.LastIndexOf(",") = StringaTot3.Length - 2 Then
+                        If Tot3.ToString.LastIndexOf(",") = Tot3.ToString.Length - 2 Then
                             Bordo = 10 : Stringa = "0"
                         ElseIf StringaTot3.LastIndexOf(",") = StringaTot3.Length - 1 Then
                             Bordo = 20 : Stringa = "00"
@@ -341,7 +341,7 @@ Partial Public Class zInsOrdinazione
                     Airiport3 = Math.Round(Airiport3, 2, MidpointRounding.AwayFromZero)
                     StringaIva3 = Airiport3.ToString.Substring(0, Airiport3.ToString.IndexOf(",") + 2)
                     If UBound(Split(Airiport3, ",")) = 1 Then
-                        If StringaIva3.LastIndexOf(",") = StringaIva3.Length - 2 Then
+                        If Airiport3.ToString.LastIndexOf(",") = Airiport3.ToString.Length - 2 Then
                             Bordo = 10 : Stringa = "0"
                         ElseIf StringaIva3.LastIndexOf(",") = StringaIva3.Length - 1 Then
                             Bordo = 20 : Stringa = "00"
@@ -363,7 +363,7 @@ Partial Public Class zInsOrdinazione
 
             StringaSconto = ImportoSconto.ToString.Substring(0, ImportoSconto.ToString.IndexOf(",") + 2)
             If UBound(Split(ImportoSconto, ",")) = 1 Then
-                If StringaSconto.LastIndexOf(",") = StringaSconto.Length - 2 Then
+                If ImportoSconto.ToString.LastIndexOf(",") = ImportoSconto.ToString.Length - 2 Then
                     Bordo = 10 : Stringa = "0"
                 ElseIf StringaSconto.LastIndexOf(",") = StringaSconto.Length - 1 Then
                     Bordo = 20 : Stringa = "00"
@@ -380,7 +380,7 @@ Partial Public Class zInsOrdinazione
             Imponibile = (Tot0 + Tot1 + Tot2 + Tot3)
             TOTALEstringa = Imponibile.ToString.Substring(0, Imponibile.ToString.IndexOf(",") + 2)
             If UBound(Split(Imponibile, ",")) = 1 Then
-                If TOTALEstringa.LastIndexOf(",") = TOTALEstringa.Length - 2 Then
+                If Imponibile.ToString.LastIndexOf(",") = Imponibile.ToString.Length - 2 Then
                     Bordo = 10 : Stringa = "0"
                 ElseIf TOTALEstringa.LastIndexOf(",") = TOTALEstringa.Length - 1 Then
                     Bordo = 20 : Stringa = "00"
@@ -397,9 +397,9 @@ Partial Public Class zInsOrdinazione
 
 
             Ttot = Imponibile - (ImportoSconto) + (CDbl(TextBox15.Text) * 1) + (CDbl(TextBox16.Text) * 1) + (CDbl(TextBox17.Text) * 1)
-            StringaNetto = Ttot.ToString.Substring(0, StringaNetto.ToString.IndexOf(",") + 2)
+            StringaNetto = Ttot.ToString.Substring(0, Ttot.ToString.IndexOf(",") + 2)
             If UBound(Split(Ttot, ",")) = 1 Then
-                If StringaNetto.LastIndexOf(",") = StringaNetto.Length - 2 Then
+                If Ttot.ToString.LastIndexOf(",") = Ttot.ToString.Length - 2 Then
                     Bordo = 10 : Stringa = "0"
                 ElseIf StringaNetto.LastIndexOf(",") = StringaNetto.Length - 1 Then
                     Bordo = 20 : Stringa = "00"
@@ -419,7 +419,7 @@ Partial Public Class zInsOrdinazione
 
             StringaIva = TotaleIva.ToString.Substring(0, TotaleIva.ToString.IndexOf(",") + 2)
             If UBound(Split(TotaleIva, ",")) = 1 Then
-                If StringaIva.LastIndexOf(",") = StringaIva.Length - 2 Then
+                If TotaleIva.ToString.LastIndexOf(",") = TotaleIva.ToString.Length - 2 Then
                     Bordo = 10 : Stringa = "0"
                 ElseIf StringaIva.LastIndexOf(",") = StringaIva.Length - 1 Then
                     Bordo = 20 : Stringa = "00"
