@@ -281,7 +281,7 @@ Partial Public Class zInsPreventivo
                     QTAp = TotServ1.ToString.Substring(0, TotServ1.ToString.IndexOf(",") + 2)
 
                     If UBound(Split(TotServ1, ",")) = 1 Then
-                        If QTAp.LastIndexOf(",") = QTAp.Length - 2 Then
+                        If TotServ1.ToString.LastIndexOf(",") = TotServ1.ToString.Length - 2 Then
                             cc = 10
                             FFAtt = "0"
                         ElseIf QTAp.LastIndexOf(",") = QTAp.Length - 1 Then
@@ -311,7 +311,7 @@ Partial Public Class zInsPreventivo
                     QTAp = TotServ2.ToString.Substring(0, TotServ2.ToString.IndexOf(",") + 2)
 
                     If UBound(Split(TotServ2, ",")) = 1 Then
-                        If QTAp.LastIndexOf(",") = QTAp.Length - 2 Then
+                        If TotServ2.ToString.LastIndexOf(",") = TotServ2.ToString.Length - 2 Then
                             cc = 10
                             FFAtt = "0"
                         ElseIf QTAp.LastIndexOf(",") = QTAp.Length - 1 Then
@@ -340,7 +340,7 @@ Partial Public Class zInsPreventivo
                     IomportoIva = ImportoIV2.ToString.Substring(0, ImportoIV2.ToString.IndexOf(",") + 2)
 
                     If UBound(Split(ImportoIV2, ",")) = 1 Then
-                        If IomportoIva.LastIndexOf(",") = IomportoIva.Length - 2 Then
+                        If ImportoIV2.ToString.LastIndexOf(",") = ImportoIV2.ToString.Length - 2 Then
                             cc = 10
                             FFAtt = "0"
                         ElseIf IomportoIva.LastIndexOf(",") = IomportoIva.Length - 1 Then
@@ -360,7 +360,7 @@ Partial Public Class zInsPreventivo
                     QTAp = TotServ3.ToString.Substring(0, TotServ3.ToString.IndexOf(",") + 2)
 
                     If UBound(Split(TotServ3, ",")) = 1 Then
-                        If QTAp.LastIndexOf(",") = QTAp.Length - 2 Then
+                        If TotServ3.ToString.LastIndexOf(",") = TotServ3.ToString.Length - 2 Then
                             cc = 10
                             FFAtt = "0"
                         ElseIf QTAp.LastIndexOf(",") = QTAp.Length - 1 Then
@@ -384,7 +384,7 @@ Partial Public Class zInsPreventivo
                     IomportoIva = ImportoIV3.ToString.Substring(0, ImportoIV3.ToString.IndexOf(",") + 2)
 
                     If UBound(Split(ImportoIV3, ",")) = 1 Then
-                        If IomportoIva.LastIndexOf(",") = IomportoIva.Length - 2 Then
+                        If ImportoIV3.ToString.LastIndexOf(",") = ImportoIV3.ToString.Length - 2 Then
                             cc = 10
                             FFAtt = "0"
                         ElseIf IomportoIva.LastIndexOf(",") = IomportoIva.Length - 1 Then
@@ -403,7 +403,7 @@ Partial Public Class zInsPreventivo
                     QTAp = TotServ4.ToString.Substring(0, TotServ4.ToString.IndexOf(",") + 2)
 
                     If UBound(Split(QTAp, ",")) = 1 Then
-                        If QTAp.LastIndexOf(",") = QTAp.Length - 2 Then
+                        If TotServ4.ToString.LastIndexOf(",") = TotServ4.ToString.Length - 2 Then
                             cc = 10
                             FFAtt = "0"
                         ElseIf QTAp.LastIndexOf(",") = QTAp.Length - 1 Then
@@ -429,7 +429,7 @@ Partial Public Class zInsPreventivo
 
                     If UBound(Split(ImportoIV4, ",")) = 1 Then
 
-                        If IomportoIva.LastIndexOf(",") = IomportoIva.Length - 2 Then
+                        If ImportoIV4.ToString.LastIndexOf(",") = ImportoIV4.ToString.Length - 2 Then
                             cc = 10
                             FFAtt = "0"
                         ElseIf IomportoIva.LastIndexOf(",") = IomportoIva.Length - 1 Then
@@ -458,7 +458,7 @@ Partial Public Class zInsPreventivo
             TOT = TotalePagina.ToString.Substring(0, TotalePagina.ToString.IndexOf(",") + 2)
 
             If UBound(Split(TotalePagina, ",")) = 1 Then
-                If TOT.LastIndexOf(",") = TOT.Length - 2 Then
+                If TotalePagina.ToString.LastIndexOf(",") = TotalePagina.ToString.Length - 2 Then
                     cc = 10
                     FFAtt = "0"
                 ElseIf TOT.LastIndexOf(",") = TOT.Length - 1 Then
@@ -479,7 +479,7 @@ Partial Public Class zInsPreventivo
             TOT = TotaleComplessivo.ToString.Substring(0, TotaleComplessivo.ToString.IndexOf(",") + 2)
 
             If UBound(Split(TotaleComplessivo, ",")) = 1 Then
-                If TOT.LastIndexOf(",") = TOT.Length - 2 Then
+                If TotaleComplessivo.ToString.LastIndexOf(",") = TotaleComplessivo.ToString.Length - 2 Then
                     cc = 10
                     FFAtt = "0"
                 ElseIf TOT.LastIndexOf(",") = TOT.Length - 1 Then
@@ -500,10 +500,10 @@ Partial Public Class zInsPreventivo
             ' example, 500 - 400 + 10 + 2 + 0 = 112.
             xDaPa = TotaleComplessivo - TotalePagina + TextBox15.Text * 1 + TextBox16.Text * 1 + TextBox17.Text * 1
 
-            app1 = xDaPa.ToString.Substring(0, app1.ToString.IndexOf(",") + 2)
+            app1 = xDaPa.ToString.Substring(0, xDaPa.ToString.IndexOf(",") + 2)
 
             If UBound(Split(xDaPa, ",")) = 1 Then
-                If app1.LastIndexOf(",") = app1.Length - 2 Then
+                If xDaPa.ToString.LastIndexOf(",") = xDaPa.ToString.Length - 2 Then
                     cc = 10
                     FFAtt = "0"
                 ElseIf app1.LastIndexOf(",") = app1.Length - 1 Then
@@ -525,7 +525,7 @@ Partial Public Class zInsPreventivo
             TOT = xDaPa1.ToString.Substring(0, xDaPa1.ToString.IndexOf(",") + 2)
 
             If UBound(Split(xDaPa1, ",")) = 1 Then
-                If TOT.LastIndexOf(",") = TOT.Length - 2 Then
+                If xDaPa1.ToString.LastIndexOf(",") = xDaPa1.ToString.Length - 2 Then
                     cc = 10
                     FFAtt = "0"
                 ElseIf TOT.LastIndexOf(",") = TOT.Length - 1 Then
