@@ -489,10 +489,10 @@ Partial Public Class zInsRicevutaFiscale
 
             'Imposta 
             imposta = (sommaimponibile - totalefinale) + (TextBox15.Text * 1) + (TextBox16.Text * 1) + (TextBox17.Text * 1)
-            impostastr = imposta.ToString.Substring(0, impostastr.ToString.IndexOf(",") + 2)
+            impostastr = imposta.ToString.Substring(0, imposta.ToString.IndexOf(",") + 2)
 
             If UBound(Split(imposta, ",")) = 1 Then
-                If impostastr.LastIndexOf(",") = (impostastr.Length - 2) Then
+                If imposta.ToString.LastIndexOf(",") = (imposta.ToString.Length - 2) Then
                     Spazio = 10
                     SpazioStr = "0"
                 ElseIf impostastr.LastIndexOf(",") = (impostastr.Length - 1) Then
