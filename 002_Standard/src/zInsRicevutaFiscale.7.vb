@@ -405,9 +405,8 @@ erroreemettifattura:
     End Sub
 
     Private Sub TextBox15_MouseClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBox15.MouseClick
-        ' Clicking this box clears TextBox12, not the box clicked, and only when TextBox12
-        ' shows "0,00".
-        If TextBox12.Text = "0,00" Then TextBox12.Text = "" Else Exit Sub
+        ' Clicking this box clears it, only when it shows "0,00".
+        If TextBox15.Text = "0,00" Then TextBox15.Text = "" Else Exit Sub
     End Sub
 
     Private Sub TextBox16_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox16.KeyPress
@@ -417,7 +416,7 @@ erroreemettifattura:
     End Sub
 
     Private Sub TextBox16_MouseClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBox16.MouseClick
-        If TextBox12.Text = "0,00" Then TextBox12.Text = "" Else Exit Sub
+        If TextBox16.Text = "0,00" Then TextBox16.Text = "" Else Exit Sub
     End Sub
 
     Private Sub TextBox17_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox17.KeyPress
@@ -427,7 +426,7 @@ erroreemettifattura:
     End Sub
 
     Private Sub TextBox17_MouseClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBox17.MouseClick
-        If TextBox12.Text = "0,00" Then TextBox12.Text = "" Else Exit Sub
+        If TextBox17.Text = "0,00" Then TextBox17.Text = "" Else Exit Sub
     End Sub
 
     Private Sub DataGridView1_CellContentClick(sender As System.Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView1.CellContentClick
