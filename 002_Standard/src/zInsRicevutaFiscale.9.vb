@@ -228,7 +228,7 @@ Partial Public Class zInsRicevutaFiscale
                     stringaiva1 = iva1.ToString.Substring(0, iva1.ToString.IndexOf(",") + 2)
                     'posizione ','
                     If UBound(Split(iva1, ",")) = 1 Then
-                        If stringaiva1.LastIndexOf(",") = stringaiva1.Length - 2 Then
+                        If iva1.ToString.LastIndexOf(",") = iva1.ToString.Length - 2 Then
                             camponuovo = 10
                             text = "0"
                         ElseIf stringaiva1.LastIndexOf(",") = stringaiva1.Length - 1 Then
@@ -255,7 +255,7 @@ Partial Public Class zInsRicevutaFiscale
                     stringaiva1 = iva2.ToString.Substring(0, iva2.ToString.IndexOf(",") + 2)
                     'posizione ','
                     If UBound(Split(iva2, ",")) = 1 Then
-                        If stringaiva1.LastIndexOf(",") = stringaiva1.Length - 2 Then
+                        If iva2.ToString.LastIndexOf(",") = iva2.ToString.Length - 2 Then
                             camponuovo = 10
                             text = "0"
                         ElseIf stringaiva1.LastIndexOf(",") = stringaiva1.Length - 1 Then
@@ -281,7 +281,7 @@ Partial Public Class zInsRicevutaFiscale
                     stringaiva2 = imps22.ToString.Substring(0, imps22.ToString.IndexOf(",") + 2)
                     'posizione ','
                     If UBound(Split(imps22, ",")) = 1 Then
-                        If stringaiva2.LastIndexOf(",") = stringaiva2.Length - 2 Then
+                        If imps22.ToString.LastIndexOf(",") = imps22.ToString.Length - 2 Then
                             camponuovo = 10
                             text = "0"
                         ElseIf stringaiva2.LastIndexOf(",") = stringaiva2.Length - 1 Then
@@ -300,7 +300,7 @@ Partial Public Class zInsRicevutaFiscale
                     stringaiva1 = iva3.ToString.Substring(0, iva3.ToString.IndexOf(",") + 2)
                     'posizione ','
                     If UBound(Split(iva3, ",")) = 1 Then
-                        If stringaiva1.LastIndexOf(",") = stringaiva1.Length - 2 Then
+                        If iva3.ToString.LastIndexOf(",") = iva3.ToString.Length - 2 Then
                             camponuovo = 10
                             text = "0"
                         ElseIf stringaiva1.LastIndexOf(",") = stringaiva1.Length - 1 Then
@@ -322,7 +322,7 @@ Partial Public Class zInsRicevutaFiscale
                     stringaiva2 = imps32.ToString.Substring(0, imps32.ToString.IndexOf(",") + 2)
                     'posizione ','
                     If UBound(Split(imps32, ",")) = 1 Then
-                        If stringaiva2.LastIndexOf(",") = stringaiva2.Length - 2 Then
+                        If imps32.ToString.LastIndexOf(",") = imps32.ToString.Length - 2 Then
                             camponuovo = 10
                             text = "0"
                         ElseIf stringaiva2.LastIndexOf(",") = stringaiva2.Length - 1 Then
@@ -340,7 +340,7 @@ Partial Public Class zInsRicevutaFiscale
 
                     stringaiva1 = iva4.ToString.Substring(0, iva4.ToString.IndexOf(",") + 2)
                     If UBound(Split(stringaiva1, ",")) = 1 Then
-                        If stringaiva1.LastIndexOf(",") = stringaiva1.Length - 2 Then
+                        If iva4.ToString.LastIndexOf(",") = iva4.ToString.Length - 2 Then
                             camponuovo = 10
                             text = "0"
                         ElseIf stringaiva1.LastIndexOf(",") = stringaiva1.Length - 1 Then
@@ -362,7 +362,7 @@ Partial Public Class zInsRicevutaFiscale
                     stringaiva2 = imps42.ToString.Substring(0, imps42.ToString.IndexOf(",") + 2)
                     'posizione ','
                     If UBound(Split(imps42, ",")) = 1 Then
-                        If stringaiva2.LastIndexOf(",") = stringaiva2.Length - 2 Then
+                        If imps42.ToString.LastIndexOf(",") = imps42.ToString.Length - 2 Then
                             camponuovo = 10
                             text = "0"
                         ElseIf stringaiva2.LastIndexOf(",") = stringaiva2.Length - 1 Then
@@ -386,7 +386,7 @@ Partial Public Class zInsRicevutaFiscale
             totaleimpo = imps1 + imps2 + imps3 + imps4
             stringamonteo = totaleimpo.ToString.Substring(0, totaleimpo.ToString.IndexOf(",") + 2)
             If UBound(Split(totaleimpo, ",")) = 1 Then
-                If stringamonteo.LastIndexOf(",") = stringamonteo.Length - 2 Then
+                If totaleimpo.ToString.LastIndexOf(",") = totaleimpo.ToString.Length - 2 Then
                     camponuovo = 10
                     text = "0"
                 ElseIf stringamonteo.LastIndexOf(",") = stringamonteo.Length - 1 Then
@@ -405,7 +405,7 @@ Partial Public Class zInsRicevutaFiscale
             Da = iva1 + iva2 + iva3 + iva4
             stringamonteo = Da.ToString.Substring(0, Da.ToString.IndexOf(",") + 2)
             If UBound(Split(Da, ",")) = 1 Then
-                If stringamonteo.LastIndexOf(",") = stringamonteo.Length - 2 Then
+                If Da.ToString.LastIndexOf(",") = Da.ToString.Length - 2 Then
                     camponuovo = 10
                     text = "0"
                 ElseIf stringamonteo.LastIndexOf(",") = stringamonteo.Length - 1 Then
@@ -426,9 +426,9 @@ Partial Public Class zInsRicevutaFiscale
             ' Multiplying each payment box by 1 forces its text into a number. An empty or
             ' non-numeric box raises an error, and the page ends at Errore.
             result = Da - totaleimpo + (TextBox15.Text * 1) + (TextBox16.Text * 1) + (TextBox17.Text * 1)
-            stringaiva3 = result.ToString.Substring(0, stringaiva3.ToString.IndexOf(",") + 2)
+            stringaiva3 = result.ToString.Substring(0, result.ToString.IndexOf(",") + 2)
             If UBound(Split(result, ",")) = 1 Then
-                If stringaiva3.LastIndexOf(",") = stringaiva3.Length - 2 Then
+                If result.ToString.LastIndexOf(",") = result.ToString.Length - 2 Then
                     camponuovo = 10
                     text = "0"
                 ElseIf stringaiva3.LastIndexOf(",") = stringaiva3.Length - 1 Then
@@ -448,7 +448,7 @@ Partial Public Class zInsRicevutaFiscale
             Dim toting = tota.ToString.Substring(0, tota.ToString.IndexOf(",") + 2)
 
             If UBound(Split(tota, ",")) = 1 Then
-                If toting.LastIndexOf(",") = toting.Length - 2 Then
+                If tota.ToString.LastIndexOf(",") = tota.ToString.Length - 2 Then
                     camponuovo = 10
                     text = "0"
                 ElseIf toting.LastIndexOf(",") = toting.Length - 1 Then
