@@ -85,9 +85,7 @@ Partial Public Class zModDDT
                 'calcolo il totale al netto dello sconto se fisso o "di prezzoin percentuale"
                 quantità = ((drMyData(4) * drMyData(5)) - drMyData(7)) + (((drMyData(4) * drMyData(5)) - drMyData(7)) * drMyData(6))
 
-                ' A discount whose whole part is not zero (1.00 or more, or -1.00 or less) takes
-                ' this branch. Smaller discounts, such as 0.50, take the Else branch.
-                If Int(DataGridView1.Rows(y).Cells(7).Value) <> 0 Then
+                If CDbl(DataGridView1.Rows(y).Cells(7).Value) <> 0 Then
                     'se lo sconto non è Int allora iva compresa
                     Dim aliquota As Integer
                     imponibileriga = CDbl(DataGridView1.Rows(y).Cells(4).Value)
@@ -114,7 +112,7 @@ Partial Public Class zModDDT
 
                 Else
                     'se lo sconto è Int allora Iva Esclusa
-                    Dim aliquota As Integer
+                    Dim aliquota As Integer = 0
                     stringa = DataGridView1.Rows(y).Cells(6).Value.ToString
                     Select Case stringa
 
@@ -130,9 +128,8 @@ Partial Public Class zModDDT
                             aliquota = 20
 
                     End Select
-                    ' Here the discount is taken off each piece and rounded before multiplying by
-                    ' the pieces. With 10 per piece, rate 20, discount 0.50 and 2 pieces: (10 + 2
-                    ' - 0.50) * 2 = 23.00.
+                    ' Here there is no discount, and the price is rounded before multiplying by the
+                    ' pieces. With 10 per piece, rate 20 and 2 pieces: (10 + 2) * 2 = 24.00.
                     DataGridView1.Rows(y).Cells(8).Value = Round((DataGridView1.Rows(y).Cells(4).Value + (DataGridView1.Rows(y).Cells(4).Value * (aliquota / 100)) - DataGridView1.Rows(y).Cells(7).Value), 2, MidpointRounding.AwayFromZero) * DataGridView1.Rows(y).Cells(1).Value
 
                 End If
