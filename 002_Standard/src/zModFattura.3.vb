@@ -325,7 +325,7 @@ Partial Public Class zModFattura
                     ' ",00" is appended: 120 prints as 120,00.
                     T9 = TImponibileFIVA1.ToString.Substring(0, TImponibileFIVA1.ToString.IndexOf(",") + 2)
                     If UBound(Split(TImponibileFIVA1, ",")) = 1 Then
-                        If T9.LastIndexOf(",") = T9.Length - 2 Then
+                        If TImponibileFIVA1.ToString.LastIndexOf(",") = TImponibileFIVA1.ToString.Length - 2 Then
                             x = 10
                             y = "0"
                         ElseIf T9.LastIndexOf(",") = T9.Length - 1 Then
@@ -352,7 +352,7 @@ Partial Public Class zModFattura
 
                     T7 = IvaFIVA1.ToString.Substring(0, IvaFIVA1.ToString.IndexOf(",") + 2)
                     If UBound(Split(IvaFIVA1, ",")) = 1 Then
-                        If T7.LastIndexOf(",") = T7.Length - 2 Then
+                        If IvaFIVA1.ToString.LastIndexOf(",") = IvaFIVA1.ToString.Length - 2 Then
                             x = 10
                             y = "0"
                         ElseIf T7.LastIndexOf(",") = T7.Length - 1 Then
@@ -370,7 +370,7 @@ Partial Public Class zModFattura
 
                     T10 = TImponibileFIVA2.ToString.Substring(0, TImponibileFIVA2.ToString.IndexOf(",") + 2)
                     If UBound(Split(TImponibileFIVA2, ",")) = 1 Then
-                        If T10.LastIndexOf(",") = T10.Length - 2 Then
+                        If TImponibileFIVA2.ToString.LastIndexOf(",") = TImponibileFIVA2.ToString.Length - 2 Then
                             x = 10
                             y = "0"
                         ElseIf T10.LastIndexOf(",") = T10.Length - 1 Then
@@ -393,7 +393,7 @@ Partial Public Class zModFattura
 
                     T8 = IvaFIVA2.ToString.Substring(0, IvaFIVA2.ToString.IndexOf(",") + 2)
                     If UBound(Split(IvaFIVA2, ",")) = 1 Then
-                        If T8.LastIndexOf(",") = T8.Length - 2 Then
+                        If IvaFIVA2.ToString.LastIndexOf(",") = IvaFIVA2.ToString.Length - 2 Then
                             x = 10
                             y = "0"
                         ElseIf T8.LastIndexOf(",") = T8.Length - 1 Then
@@ -411,7 +411,7 @@ Partial Public Class zModFattura
 
                     T11 = TImponibileFIVA3.ToString.Substring(0, TImponibileFIVA3.ToString.IndexOf(",") + 2)
                     If UBound(Split(TImponibileFIVA3, ",")) = 1 Then
-                        If T11.LastIndexOf(",") = T11.Length - 2 Then
+                        If TImponibileFIVA3.ToString.LastIndexOf(",") = TImponibileFIVA3.ToString.Length - 2 Then
                             x = 10
                             y = "0"
                         ElseIf T11.LastIndexOf(",") = T11.Length - 1 Then
@@ -433,7 +433,7 @@ Partial Public Class zModFattura
 
                     T4 = IvaFIVA3.ToString.Substring(0, IvaFIVA3.ToString.IndexOf(",") + 2)
                     If UBound(Split(IvaFIVA3, ",")) = 1 Then
-                        If T4.LastIndexOf(",") = T4.Length - 2 Then
+                        If IvaFIVA3.ToString.LastIndexOf(",") = IvaFIVA3.ToString.Length - 2 Then
                             x = 10
                             y = "0"
                         ElseIf T4.LastIndexOf(",") = T4.Length - 1 Then
@@ -451,7 +451,7 @@ Partial Public Class zModFattura
 
                     T12 = TImponibileFIVA4.ToString.Substring(0, TImponibileFIVA4.ToString.IndexOf(",") + 2)
                     If UBound(Split(T12, ",")) = 1 Then
-                        If T12.LastIndexOf(",") = T12.Length - 2 Then
+                        If TImponibileFIVA4.ToString.LastIndexOf(",") = TImponibileFIVA4.ToString.Length - 2 Then
                             x = 10
                             y = "0"
                         ElseIf T12.LastIndexOf(",") = T12.Length - 1 Then
@@ -474,7 +474,7 @@ Partial Public Class zModFattura
 
                     T5 = IvaFIVA4.ToString.Substring(0, IvaFIVA4.ToString.IndexOf(",") + 2)
                     If UBound(Split(IvaFIVA4, ",")) = 1 Then
-                        If T5.LastIndexOf(",") = T5.Length - 2 Then
+                        If IvaFIVA4.ToString.LastIndexOf(",") = IvaFIVA4.ToString.Length - 2 Then
                             x = 10
                             y = "0"
                         ElseIf T5.LastIndexOf(",") = T5.Length - 1 Then
@@ -496,7 +496,7 @@ Partial Public Class zModFattura
             TotaleImposta = TImpostaFIVA1 + TImpostaFIVA2 + TImpostaFIVA3 + TImpostaFIVA4
             T1 = TotaleImposta.ToString.Substring(0, TotaleImposta.ToString.IndexOf(",") + 2)
             If UBound(Split(TotaleImposta, ",")) = 1 Then
-                If T1.LastIndexOf(",") = T1.Length - 2 Then
+                If TotaleImposta.ToString.LastIndexOf(",") = TotaleImposta.ToString.Length - 2 Then
                     x = 10
                     y = "0"
                 ElseIf T1.LastIndexOf(",") = T1.Length - 1 Then
@@ -515,7 +515,7 @@ Partial Public Class zModFattura
             TotaleImponibile = TImponibileFIVA1 + TImponibileFIVA2 + TImponibileFIVA3 + TImponibileFIVA4
             T2 = TotaleImponibile.ToString.Substring(0, TotaleImponibile.ToString.IndexOf(",") + 2)
             If UBound(Split(TotaleImponibile, ",")) = 1 Then
-                If T2.LastIndexOf(",") = T2.Length - 2 Then
+                If TotaleImponibile.ToString.LastIndexOf(",") = TotaleImponibile.ToString.Length - 2 Then
                     x = 10
                     y = "0"
                 ElseIf T2.LastIndexOf(",") = T2.Length - 1 Then
@@ -533,9 +533,9 @@ Partial Public Class zModFattura
             ' Multiplying by 1 turns the three charge boxes into numbers. An empty or non-numeric
             ' box raises and goes to the handler.
             Totale = TotaleImponibile - TotaleImposta + (TextBox15.Text * 1) + (TextBox16.Text * 1) + (TextBox17.Text * 1)
-            T3 = Totale.ToString.Substring(0, T3.ToString.IndexOf(",") + 2)
+            T3 = Totale.ToString.Substring(0, Totale.ToString.IndexOf(",") + 2)
             If UBound(Split(Totale, ",")) = 1 Then
-                If T3.LastIndexOf(",") = T3.Length - 2 Then
+                If Totale.ToString.LastIndexOf(",") = Totale.ToString.Length - 2 Then
                     x = 10
                     y = "0"
                 ElseIf T3.LastIndexOf(",") = T3.Length - 1 Then
@@ -553,7 +553,7 @@ Partial Public Class zModFattura
             TotaleIva = IvaFIVA1 + IvaFIVA2 + IvaFIVA3 + IvaFIVA4
             T6 = TotaleIva.ToString.Substring(0, TotaleIva.ToString.IndexOf(",") + 2)
             If UBound(Split(TotaleIva, ",")) = 1 Then
-                If T6.LastIndexOf(",") = T6.Length - 2 Then
+                If TotaleIva.ToString.LastIndexOf(",") = TotaleIva.ToString.Length - 2 Then
                     x = 10
                     y = "0"
                 ElseIf T6.LastIndexOf(",") = T6.Length - 1 Then
