@@ -65,9 +65,7 @@ Partial Public Class zModFattura
                 aliquotariga = readercontenutofatt(6)
                 DataGridView1.Rows(a).Cells(7).Value = readercontenutofatt(7)
                 totaleriga = readercontenutofatt(4) * readercontenutofatt(5) - readercontenutofatt(7) + (readercontenutofatt(4) * readercontenutofatt(5) - readercontenutofatt(7)) * readercontenutofatt(6)
-                ' Int truncates, so a discount between 0 and 1 takes the Else branch. There it is
-                ' subtracted from each unit before multiplying by quantity.
-                If Int(DataGridView1.Rows(a).Cells(7).Value) <> 0 Then
+                If CDbl(DataGridView1.Rows(a).Cells(7).Value) <> 0 Then
                     Dim totalerigacondiva1 As Double = totalerigaivaess
                     Dim iva As Double = DataGridView1.Rows(a).Cells(7).Value
                     Dim qta As Double = DataGridView1.Rows(a).Cells(1).Value
