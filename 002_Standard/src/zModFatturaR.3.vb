@@ -227,7 +227,7 @@ Partial Class zModFatturaR
                     ' culture writes the decimal separator as a comma.
                     TotRigheFatt = VALOREDOUBV1.ToString.Substring(0, VALOREDOUBV1.ToString.IndexOf(",") + 2)
                     If UBound(Split(VALOREDOUBV1, ",")) = 1 Then
-                        If TotRigheFatt.LastIndexOf(",") = TotRigheFatt.Length - 2 Then
+                        If VALOREDOUBV1.ToString.LastIndexOf(",") = VALOREDOUBV1.ToString.Length - 2 Then
                             spazio = 10
                             ValoreNumerico = "0"
                         ElseIf TotRigheFatt.LastIndexOf(",") = TotRigheFatt.Length - 1 Then
@@ -249,7 +249,7 @@ Partial Class zModFatturaR
                     '******Riga 2*********
                     Dim VALOREDOUBV2NEW As String = VALOREDOUBV2.ToString.Substring(0, VALOREDOUBV2.ToString.IndexOf(",") + 2)
                     If UBound(Split(VALOREDOUBV2, ",")) = 1 Then
-                        If VALOREDOUBV2NEW.LastIndexOf(",") = VALOREDOUBV2NEW.Length - 2 Then
+                        If VALOREDOUBV2.ToString.LastIndexOf(",") = VALOREDOUBV2.ToString.Length - 2 Then
                             spazio = 10
                             ValoreNumerico = "0"
                         ElseIf VALOREDOUBV2NEW.LastIndexOf(",") = VALOREDOUBV2NEW.Length - 1 Then
@@ -271,7 +271,7 @@ Partial Class zModFatturaR
                     VALOREDOUBI2 = Math.Round(VALOREDOUBI2, 2, MidpointRounding.AwayFromZero)
                     Dim VALOREDOUBI2NEW As String = VALOREDOUBI2.ToString.Substring(0, VALOREDOUBI2.ToString.IndexOf(",") + 2)
                     If UBound(Split(VALOREDOUBI2, ",")) = 1 Then
-                        If VALOREDOUBI2NEW.LastIndexOf(",") = VALOREDOUBI2NEW.Length - 2 Then
+                        If VALOREDOUBI2.ToString.LastIndexOf(",") = VALOREDOUBI2.ToString.Length - 2 Then
                             spazio = 10
                             ValoreNumerico = "0"
                         ElseIf VALOREDOUBI2NEW.LastIndexOf(",") = VALOREDOUBI2NEW.Length - 1 Then
@@ -288,7 +288,7 @@ Partial Class zModFatturaR
                     '**** Riga 3 ********8
                     Dim VALOREDOUBV3NEW As String = VALOREDOUBV3.ToString.Substring(0, VALOREDOUBV3.ToString.IndexOf(",") + 2)
                     If UBound(Split(VALOREDOUBV3, ",")) = 1 Then
-                        If VALOREDOUBV3NEW.LastIndexOf(",") = VALOREDOUBV3NEW.Length - 2 Then
+                        If VALOREDOUBV3.ToString.LastIndexOf(",") = VALOREDOUBV3.ToString.Length - 2 Then
                             spazio = 10
                             ValoreNumerico = "0"
                         ElseIf VALOREDOUBV3NEW.LastIndexOf(",") = VALOREDOUBV3NEW.Length - 1 Then
@@ -307,7 +307,7 @@ Partial Class zModFatturaR
                     VALOREDOUBI3 = Math.Round(VALOREDOUBI3, 2, MidpointRounding.AwayFromZero)
                     Dim VALOREDOUBI3NEW As String = VALOREDOUBI3.ToString.Substring(0, VALOREDOUBI3.ToString.IndexOf(",") + 2)
                     If UBound(Split(VALOREDOUBI3, ",")) = 1 Then
-                        If VALOREDOUBI3NEW.LastIndexOf(",") = VALOREDOUBI3NEW.Length - 2 Then
+                        If VALOREDOUBI3.ToString.LastIndexOf(",") = VALOREDOUBI3.ToString.Length - 2 Then
                             spazio = 10
                             ValoreNumerico = "0"
                         ElseIf VALOREDOUBI3NEW.LastIndexOf(",") = VALOREDOUBI3NEW.Length - 1 Then
@@ -325,7 +325,7 @@ Partial Class zModFatturaR
                     '******* Riga 4 ********
                     Dim VALOREDOUBV4NEW As String = VALOREDOUBV4.ToString.Substring(0, VALOREDOUBV4.ToString.IndexOf(",") + 2)
                     If UBound(Split(VALOREDOUBV4NEW, ",")) = 1 Then
-                        If VALOREDOUBV4NEW.LastIndexOf(",") = VALOREDOUBV4NEW.Length - 2 Then
+                        If VALOREDOUBV4.ToString.LastIndexOf(",") = VALOREDOUBV4.ToString.Length - 2 Then
                             spazio = 10
                             ValoreNumerico = "0"
                         ElseIf VALOREDOUBV4NEW.LastIndexOf(",") = VALOREDOUBV4NEW.Length - 1 Then
@@ -344,7 +344,7 @@ Partial Class zModFatturaR
                     VALOREDOUBI4 = Math.Round(VALOREDOUBI4, 2, MidpointRounding.AwayFromZero)
                     Dim VALOREDOUBI4NEW As String = VALOREDOUBI4.ToString.Substring(0, VALOREDOUBI4.ToString.IndexOf(",") + 2)
                     If UBound(Split(VALOREDOUBI4, ",")) = 1 Then
-                        If VALOREDOUBI4NEW.LastIndexOf(",") = VALOREDOUBI4NEW.Length - 2 Then
+                        If VALOREDOUBI4.ToString.LastIndexOf(",") = VALOREDOUBI4.ToString.Length - 2 Then
                             spazio = 10
                             ValoreNumerico = "0"
                         ElseIf VALOREDOUBI4NEW.LastIndexOf(",") = VALOREDOUBI4NEW.Length - 1 Then
@@ -366,7 +366,7 @@ Partial Class zModFatturaR
             Dim VTOTNEW As String = VTOT.ToString.Substring(0, VTOT.ToString.IndexOf(",") + 2)
             '***************Imponibile
             If UBound(Split(VTOT, ",")) = 1 Then
-                If VTOTNEW.LastIndexOf(",") = VTOTNEW.Length - 2 Then
+                If VTOT.ToString.LastIndexOf(",") = VTOT.ToString.Length - 2 Then
                     spazio = 10
                     ValoreNumerico = "0"
                 ElseIf VTOTNEW.LastIndexOf(",") = VTOTNEW.Length - 1 Then
@@ -388,7 +388,7 @@ Partial Class zModFatturaR
             TotDocumento = TotDocument.ToString.Substring(0, TotDocument.ToString.IndexOf(",") + 2)
 
             If UBound(Split(TotDocument, ",")) = 1 Then
-                If TotDocumento.LastIndexOf(",") = TotDocumento.Length - 2 Then
+                If TotDocument.ToString.LastIndexOf(",") = TotDocument.ToString.Length - 2 Then
                     spazio = 10
                     ValoreNumerico = "0"
                 ElseIf TotDocumento.LastIndexOf(",") = TotDocumento.Length - 1 Then
@@ -406,9 +406,9 @@ Partial Class zModFatturaR
             ' culture. Empty or non-numeric text raises an error, which jumps to L0 and ends the
             ' page there.
             Dim totfattureB As Double = TotDocument - VTOT + TextBox15.Text * 1 + TextBox16.Text * 1 + TextBox17.Text * 1
-            ValoreCalcolatoNewR = totfattureB.ToString.Substring(0, ValoreCalcolatoNewR.ToString.IndexOf(",") + 2)
+            ValoreCalcolatoNewR = totfattureB.ToString.Substring(0, totfattureB.ToString.IndexOf(",") + 2)
             If UBound(Split(totfattureB, ",")) = 1 Then
-                If ValoreCalcolatoNewR.LastIndexOf(",") = ValoreCalcolatoNewR.Length - 2 Then
+                If totfattureB.ToString.LastIndexOf(",") = totfattureB.ToString.Length - 2 Then
                     spazio = 10
                     ValoreNumerico = "0"
                 ElseIf ValoreCalcolatoNewR.LastIndexOf(",") = ValoreCalcolatoNewR.Length - 1 Then
@@ -426,7 +426,7 @@ Partial Class zModFatturaR
             Dim TotImposta As Double = VALOREDOUBI1 + VALOREDOUBI2 + VALOREDOUBI3 + VALOREDOUBI4
             Dim TotImpostaNEW As String = TotImposta.ToString.Substring(0, TotImposta.ToString.IndexOf(",") + 2)
             If UBound(Split(TotImposta, ",")) = 1 Then
-                If TotImpostaNEW.LastIndexOf(",") = TotImpostaNEW.Length - 2 Then
+                If TotImposta.ToString.LastIndexOf(",") = TotImposta.ToString.Length - 2 Then
                     spazio = 10
                     ValoreNumerico = "0"
                 ElseIf TotImpostaNEW.LastIndexOf(",") = TotImpostaNEW.Length - 1 Then
