@@ -361,10 +361,9 @@ Partial Public Class zModFatturaR
     End Sub
     Private Sub TextBox15_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBox15.MouseClick
 
-        ' Clicking this box empties TextBox12, not the clicked box, and only while TextBox12 reads
-        ' exactly "0,00".
-        If TextBox12.Text = "0,00" Then
-            TextBox12.Text = ""
+        ' Clicking this box empties it, only while it reads exactly "0,00".
+        If TextBox15.Text = "0,00" Then
+            TextBox15.Text = ""
         End If
 
 
@@ -378,8 +377,8 @@ Partial Public Class zModFatturaR
     End Sub
     Private Sub TextBox16_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBox16.MouseClick
 
-        If TextBox12.Text = "0,00" Then
-            TextBox12.Text = ""
+        If TextBox16.Text = "0,00" Then
+            TextBox16.Text = ""
         End If
 
 
@@ -392,8 +391,8 @@ Partial Public Class zModFatturaR
         End If
     End Sub
     Private Sub TextBox17_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBox17.MouseClick
-        If TextBox12.Text = "0,00" Then
-            TextBox12.Text = ""
+        If TextBox17.Text = "0,00" Then
+            TextBox17.Text = ""
         End If
     End Sub
 
