@@ -474,10 +474,7 @@ errHandler:
                 ' FIVA1..FIVA4 are written.
                 calc = (reader1(4) * reader1(5) - reader1(7)) + ((reader1(4) * reader1(5) - reader1(7)) * reader1(6))
 
-                ' Int floors the value, so a cell 7 amount from 0 up to (not including) 1 takes
-                ' the Else branch. There it is taken off per unit and then multiplied by the
-                ' quantity, not taken off once.
-                If Int(DataGridView1.Rows.Item(cont1).Cells(7).Value) <> 0 Then
+                If CDbl(DataGridView1.Rows.Item(cont1).Cells(7).Value) <> 0 Then
 
 
                     Dim prezzo As Double = calc2
