@@ -202,7 +202,7 @@ Partial Public Class zModPreventivo
                     ' returns -1 and only the first character is kept.
                     StJust = BaseImp1.ToString.Substring(0, BaseImp1.ToString.IndexOf(",") + 2)
                     If UBound(Split(BaseImp1, ",")) = 1 Then
-                        If StJust.LastIndexOf(",") = StJust.Length - 2 Then
+                        If BaseImp1.ToString.LastIndexOf(",") = BaseImp1.ToString.Length - 2 Then
                             PosTestA = 10
                             C1 = "0"
                         ElseIf StJust.LastIndexOf(",") = StJust.Length - 1 Then
@@ -226,7 +226,7 @@ Partial Public Class zModPreventivo
                     '----
                     StJust = BaseImp2.ToString.Substring(0, BaseImp2.ToString.IndexOf(",") + 2)
                     If UBound(Split(BaseImp2, ",")) = 1 Then
-                        If StJust.LastIndexOf(",") = StJust.Length - 2 Then
+                        If BaseImp2.ToString.LastIndexOf(",") = BaseImp2.ToString.Length - 2 Then
                             PosTestA = 10
                             C1 = "0"
                         ElseIf StJust.LastIndexOf(",") = StJust.Length - 1 Then
@@ -267,7 +267,7 @@ Partial Public Class zModPreventivo
                     '----
                     StJust = BaseImp3.ToString.Substring(0, BaseImp3.ToString.IndexOf(",") + 2)
                     If UBound(Split(BaseImp3, ",")) = 1 Then
-                        If StJust.LastIndexOf(",") = StJust.Length - 2 Then
+                        If BaseImp3.ToString.LastIndexOf(",") = BaseImp3.ToString.Length - 2 Then
                             PosTestA = 10
                             C1 = "0"
                         ElseIf StJust.LastIndexOf(",") = StJust.Length - 1 Then
@@ -304,7 +304,7 @@ Partial Public Class zModPreventivo
                     '--------------------------
                     StJust = BaseImp4.ToString.Substring(0, BaseImp4.ToString.IndexOf(",") + 2)
                     If UBound(Split(StJust, ",")) = 1 Then
-                        If StJust.LastIndexOf(",") = StJust.Length - 2 Then
+                        If BaseImp4.ToString.LastIndexOf(",") = BaseImp4.ToString.Length - 2 Then
                             PosTestA = 10
                             C1 = "0"
                         ElseIf StJust.LastIndexOf(",") = StJust.Length - 1 Then
@@ -344,7 +344,7 @@ Partial Public Class zModPreventivo
             Dim Just7 As String
             Just7 = TOTomem.ToString.Substring(0, TOTomem.ToString.IndexOf(",") + 2)
             If UBound(Split(TOTomem, ",")) = 1 Then
-                If Just7.LastIndexOf(",") = Just7.Length - 2 Then
+                If TOTomem.ToString.LastIndexOf(",") = TOTomem.ToString.Length - 2 Then
                     PosTestA = 10
                     C1 = "0"
                 ElseIf Just7.LastIndexOf(",") = Just7.Length - 1 Then
@@ -362,7 +362,7 @@ Partial Public Class zModPreventivo
             Dim TotImpT As Object = (BaseImp1 + BaseImp2 + BaseImp3 + BaseImp4)
             SRigImp = TotImpT.ToString.Substring(0, TotImpT.ToString.IndexOf(",") + 2)
             If UBound(Split(TotImpT, ",")) = 1 Then
-                If SRigImp.LastIndexOf(",") = SRigImp.Length - 2 Then
+                If TotImpT.ToString.LastIndexOf(",") = TotImpT.ToString.Length - 2 Then
                     PosTestA = 10
                     C1 = "0"
                 ElseIf SRigImp.LastIndexOf(",") = SRigImp.Length - 1 Then
@@ -381,9 +381,9 @@ Partial Public Class zModPreventivo
             ' non-numeric text raises an error and jumps to Errore. Example: taxable total 200,
             ' column-7 total 20 and charges 5, 0, 0 give 185.
             Ivadfd = (TotImpT - TOTomem) + (TextBox15.Text * 1) + (TextBox16.Text * 1) + (TextBox17.Text * 1)
-            SRigIva = Ivadfd.ToString.Substring(0, SRigIva.ToString.IndexOf(",") + 2)
+            SRigIva = Ivadfd.ToString.Substring(0, Ivadfd.ToString.IndexOf(",") + 2)
             If UBound(Split(Ivadfd, ",")) = 1 Then
-                If SRigIva.LastIndexOf(",") = SRigIva.Length - 2 Then
+                If Ivadfd.ToString.LastIndexOf(",") = Ivadfd.ToString.Length - 2 Then
                     PosTestA = 10
                     C1 = "0"
                 ElseIf SRigIva.LastIndexOf(",") = SRigIva.Length - 1 Then
@@ -402,7 +402,7 @@ Partial Public Class zModPreventivo
             Dim StJust7 As String
             StJust7 = IVATot.ToString.Substring(0, IVATot.ToString.IndexOf(",") + 2)
             If UBound(Split(IVATot, ",")) = 1 Then
-                If StJust7.LastIndexOf(",") = StJust7.Length - 2 Then
+                If IVATot.ToString.LastIndexOf(",") = IVATot.ToString.Length - 2 Then
                     PosTestA = 10
                     C1 = "0"
                 ElseIf StJust7.LastIndexOf(",") = StJust7.Length - 1 Then
