@@ -114,9 +114,7 @@ Partial Public Class zModPreventivo
 
                 appoggio3 = (objReader2.Item(4) * objReader2.Item(5)) - objReader2.Item(7) + ((objReader2.Item(4) * objReader2.Item(5)) - objReader2.Item(7)) * objReader2.Item(6)
 
-                ' Int truncates, so a line discount below 1 (for example 0.5) takes the Else
-                ' branch.
-                If Int(DataGridView1.Rows(i).Cells(7).Value) <> 0 Then
+                If CDbl(DataGridView1.Rows(i).Cells(7).Value) <> 0 Then
 
                     Aliquota = Imponibile
                     ScontoIvato = CDbl(DataGridView1.Rows(i).Cells(7).Value)
