@@ -219,7 +219,7 @@ Partial Public Class zModRicevutaFiscale
                     'IVA PER SINGOLO IMPONIBILE
                     Dim arrottamentoiva1 As String = iprezzo.ToString.Substring(0, iprezzo.ToString.IndexOf(",") + 2)
                     If UBound(Split(iprezzo, ",")) = 1 Then
-                        If arrottamentoiva1.LastIndexOf(",") = arrottamentoiva1.Length - 2 Then
+                        If iprezzo.ToString.LastIndexOf(",") = iprezzo.ToString.Length - 2 Then
                             x = 10
                             y = "0"
                         ElseIf arrottamentoiva1.LastIndexOf(",") = arrottamentoiva1.Length - 1 Then
@@ -246,7 +246,7 @@ Partial Public Class zModRicevutaFiscale
                     'CASO 2
                     Dim arrottamentoiva2 As String = iprezzo2.ToString.Substring(0, iprezzo2.ToString.IndexOf(",") + 2)
                     If UBound(Split(iprezzo2, ",")) = 1 Then
-                        If arrottamentoiva2.LastIndexOf(",") = arrottamentoiva2.Length - 2 Then
+                        If iprezzo2.ToString.LastIndexOf(",") = iprezzo2.ToString.Length - 2 Then
                             x = 10
                             y = "0"
                         ElseIf arrottamentoiva2.LastIndexOf(",") = arrottamentoiva2.Length - 1 Then
@@ -269,7 +269,7 @@ Partial Public Class zModRicevutaFiscale
 
                     Dim arrottamentoiva3 As String = sommaiva1.ToString.Substring(0, sommaiva1.ToString.IndexOf(",") + 2)
                     If UBound(Split(sommaiva1, ",")) = 1 Then
-                        If arrottamentoiva3.LastIndexOf(",") = arrottamentoiva3.Length - 2 Then
+                        If sommaiva1.ToString.LastIndexOf(",") = sommaiva1.ToString.Length - 2 Then
                             x = 10
                             y = "0"
                         ElseIf arrottamentoiva3.LastIndexOf(",") = arrottamentoiva3.Length - 1 Then
@@ -287,7 +287,7 @@ Partial Public Class zModRicevutaFiscale
                     'CASO 3
                     Dim arrottamentoiva5 As String = iprezzo3.ToString.Substring(0, iprezzo3.ToString.IndexOf(",") + 2)
                     If UBound(Split(iprezzo3, ",")) = 1 Then
-                        If arrottamentoiva5.LastIndexOf(",") = arrottamentoiva5.Length - 2 Then
+                        If iprezzo3.ToString.LastIndexOf(",") = iprezzo3.ToString.Length - 2 Then
                             x = 10
                             y = "0"
                         ElseIf arrottamentoiva5.LastIndexOf(",") = arrottamentoiva5.Length - 1 Then
@@ -308,7 +308,7 @@ Partial Public Class zModRicevutaFiscale
 
                     Dim arrottamentoiva6 As String = sommaiva2.ToString.Substring(0, sommaiva2.ToString.IndexOf(",") + 2)
                     If UBound(Split(sommaiva2, ",")) = 1 Then
-                        If arrottamentoiva6.LastIndexOf(",") = arrottamentoiva6.Length - 2 Then
+                        If sommaiva2.ToString.LastIndexOf(",") = sommaiva2.ToString.Length - 2 Then
                             x = 10
                             y = "0"
                         ElseIf arrottamentoiva6.LastIndexOf(",") = arrottamentoiva6.Length - 1 Then
@@ -326,7 +326,7 @@ Partial Public Class zModRicevutaFiscale
                     'CASO 4
                     Dim arrottamentoiva7 As String = iprezzo4.ToString.Substring(0, iprezzo4.ToString.IndexOf(",") + 2)
                     If UBound(Split(arrottamentoiva7, ",")) = 1 Then
-                        If arrottamentoiva7.LastIndexOf(",") = arrottamentoiva7.Length - 2 Then
+                        If iprezzo4.ToString.LastIndexOf(",") = iprezzo4.ToString.Length - 2 Then
                             x = 10
                             y = "0"
                         ElseIf arrottamentoiva7.LastIndexOf(",") = arrottamentoiva7.Length - 1 Then
@@ -347,7 +347,7 @@ Partial Public Class zModRicevutaFiscale
 
                     Dim arrottamentoiva8 As String = sommaiva3.ToString.Substring(0, sommaiva3.ToString.IndexOf(",") + 2)
                     If UBound(Split(sommaiva3, ",")) = 1 Then
-                        If arrottamentoiva8.LastIndexOf(",") = arrottamentoiva8.Length - 2 Then
+                        If sommaiva3.ToString.LastIndexOf(",") = sommaiva3.ToString.Length - 2 Then
                             x = 10
                             y = "0"
                         ElseIf arrottamentoiva8.LastIndexOf(",") = arrottamentoiva8.Length - 1 Then
@@ -371,7 +371,7 @@ Partial Public Class zModRicevutaFiscale
             totpagamento = iprezzototFiva1 + iprezzototFiva2 + iprezzototFiva3 + iprezzototFiva4
             Dim arrottamentoiva10 As String = totpagamento.ToString.Substring(0, totpagamento.ToString.IndexOf(",") + 2)
             If UBound(Split(totpagamento, ",")) = 1 Then
-                If arrottamentoiva10.LastIndexOf(",") = arrottamentoiva10.Length - 2 Then
+                If totpagamento.ToString.LastIndexOf(",") = totpagamento.ToString.Length - 2 Then
                     x = 10
                     y = "0"
                 ElseIf arrottamentoiva10.LastIndexOf(",") = arrottamentoiva10.Length - 1 Then
@@ -391,7 +391,7 @@ Partial Public Class zModRicevutaFiscale
             Dim imponibile As Object = iprezzo + iprezzo2 + iprezzo3 + iprezzo4
             Y1 = imponibile.ToString.Substring(0, imponibile.ToString.IndexOf(",") + 2)
             If UBound(Split(imponibile, ",")) = 1 Then
-                If Y1.LastIndexOf(",") = Y1.Length - 2 Then
+                If imponibile.ToString.LastIndexOf(",") = imponibile.ToString.Length - 2 Then
                     x = 10
                     y = "0"
                 ElseIf Y1.LastIndexOf(",") = Y1.Length - 1 Then
@@ -411,9 +411,9 @@ Partial Public Class zModRicevutaFiscale
             ' The instalment boxes are converted to numbers by "* 1". Empty or non-numeric
             ' text fails the conversion and jumps to ErrorHandler.
             totefat1 = imponibile - totpagamento + ((TextBox15.Text) * 1) + ((TextBox16.Text) * 1) + ((TextBox17.Text) * 1)
-            Y2 = (totefat1).ToString.Substring(0, Y2.ToString.IndexOf(",") + 2)
+            Y2 = (totefat1).ToString.Substring(0, totefat1.ToString.IndexOf(",") + 2)
             If UBound(Split(totefat1, ",")) = 1 Then
-                If Y2.LastIndexOf(",") = Y2.Length - 2 Then
+                If totefat1.ToString.LastIndexOf(",") = totefat1.ToString.Length - 2 Then
                     x = 10
                     y = "0"
                 ElseIf Y2.LastIndexOf(",") = Y2.Length - 1 Then
@@ -435,7 +435,7 @@ Partial Public Class zModRicevutaFiscale
 
             Dim totnetto1 As String = totnetto.ToString.Substring(0, totnetto.ToString.IndexOf(",") + 2)
             If UBound(Split(totnetto, ",")) = 1 Then
-                If totnetto1.LastIndexOf(",") = totnetto1.Length - 2 Then
+                If totnetto.ToString.LastIndexOf(",") = totnetto.ToString.Length - 2 Then
                     x = 10
                     y = "0"
                 ElseIf totnetto1.LastIndexOf(",") = totnetto1.Length - 1 Then
