@@ -314,7 +314,7 @@ Partial Public Class zModRicevutaFiscale
                     'iva 1
                     ImpImp1S = ImpImp1.ToString.Substring(0, ImpImp1.ToString.IndexOf(",") + 2)
                     If UBound(Split(CStr(ImpImp1), ",", -1, CompareMethod.Binary)) = 1 Then
-                        If ImpImp1S.LastIndexOf(",") = ImpImp1S.Length - 2 Then
+                        If ImpImp1.ToString.LastIndexOf(",") = ImpImp1.ToString.Length - 2 Then
                             NSpazi = 10
                             Accodamento = "0"
                         ElseIf ImpImp1S.LastIndexOf(",") = ImpImp1S.Length - 1 Then
@@ -338,7 +338,7 @@ Partial Public Class zModRicevutaFiscale
                     'iva 2
                     ImpImp2S = ImpImp2.ToString.Substring(0, ImpImp2.ToString.IndexOf(",") + 2)
                     If UBound(Split(CStr(ImpImp2), ",", -1, CompareMethod.Binary)) = 1 Then
-                        If ImpImp2S.LastIndexOf(",") = ImpImp2S.Length - 2 Then
+                        If ImpImp2.ToString.LastIndexOf(",") = ImpImp2.ToString.Length - 2 Then
                             NSpazi = 10
                             Accodamento = "0"
                         ElseIf ImpImp2S.LastIndexOf(",") = ImpImp2S.Length - 1 Then
@@ -360,7 +360,7 @@ Partial Public Class zModRicevutaFiscale
                     IVAImp2 = Math.Round(IVAImp2, 2, MidpointRounding.AwayFromZero)
                     IVAImp2S = IVAImp2.ToString.Substring(0, IVAImp2.ToString.IndexOf(",") + 2)
                     If UBound(Split(CStr(IVAImp2), ",", -1, CompareMethod.Binary)) = 1 Then
-                        If IVAImp2S.LastIndexOf(",") = IVAImp2S.Length - 2 Then
+                        If IVAImp2.ToString.LastIndexOf(",") = IVAImp2.ToString.Length - 2 Then
                             NSpazi = 10
                             Accodamento = "0"
                         ElseIf IVAImp2S.LastIndexOf(",") = IVAImp2S.Length - 1 Then
@@ -378,7 +378,7 @@ Partial Public Class zModRicevutaFiscale
                     'iva 3
                     ImpImp3S = ImpImp3.ToString.Substring(0, ImpImp3.ToString.IndexOf(",") + 2)
                     If UBound(Split(CStr(ImpImp3), ",", -1, CompareMethod.Binary)) = 1 Then
-                        If ImpImp3S.LastIndexOf(",") = ImpImp3S.Length - 2 Then
+                        If ImpImp3.ToString.LastIndexOf(",") = ImpImp3.ToString.Length - 2 Then
                             NSpazi = 10
                             Accodamento = "0"
                         ElseIf ImpImp3S.LastIndexOf(",") = ImpImp3S.Length - 1 Then
@@ -397,7 +397,7 @@ Partial Public Class zModRicevutaFiscale
                     IVAImp3 = Math.Round(IVAImp3, 2, MidpointRounding.AwayFromZero)
                     IVAImp3S = IVAImp3.ToString.Substring(0, IVAImp3.ToString.IndexOf(",") + 2)
                     If UBound(Split(CStr(IVAImp3), ",", -1, CompareMethod.Binary)) = 1 Then
-                        If IVAImp3S.LastIndexOf(",") = IVAImp3S.Length - 2 Then
+                        If IVAImp3.ToString.LastIndexOf(",") = IVAImp3.ToString.Length - 2 Then
                             NSpazi = 10
                             Accodamento = "0"
                         ElseIf IVAImp3S.LastIndexOf(",") = IVAImp3S.Length - 1 Then
@@ -415,7 +415,7 @@ Partial Public Class zModRicevutaFiscale
                     'iva 4
                     ImpImp4S = ImpImp4.ToString.Substring(0, ImpImp4.ToString.IndexOf(",") + 2)
                     If UBound(Split(ImpImp4S, ",", -1, CompareMethod.Binary)) = 1 Then
-                        If ImpImp4S.LastIndexOf(",") = ImpImp4S.Length - 2 Then
+                        If ImpImp4.ToString.LastIndexOf(",") = ImpImp4.ToString.Length - 2 Then
                             NSpazi = 10
                             Accodamento = "0"
                         ElseIf ImpImp4S.LastIndexOf(",") = ImpImp4S.Length - 1 Then
@@ -434,7 +434,7 @@ Partial Public Class zModRicevutaFiscale
                     IVAImp4 = Math.Round(IVAImp4, 2, MidpointRounding.AwayFromZero)
                     IVAImp4S = IVAImp4.ToString.Substring(0, IVAImp4.ToString.IndexOf(",") + 2)
                     If UBound(Split(CStr(IVAImp4), ",", -1, CompareMethod.Binary)) = 1 Then
-                        If IVAImp4S.LastIndexOf(",") = IVAImp4S.Length - 2 Then
+                        If IVAImp4.ToString.LastIndexOf(",") = IVAImp4.ToString.Length - 2 Then
                             NSpazi = 10
                             Accodamento = "0"
                         ElseIf IVAImp4S.LastIndexOf(",") = IVAImp4S.Length - 1 Then
@@ -455,7 +455,7 @@ Partial Public Class zModRicevutaFiscale
             ScontoTotale = Sconto1 + Sconto2 + Sconto3 + Sconto4
             ScontoTotaleS = ScontoTotale.ToString.Substring(0, ScontoTotale.ToString.IndexOf(",") + 2)
             If UBound(Split(CStr(ScontoTotale), ",", -1, CompareMethod.Binary)) = 1 Then
-                If ScontoTotaleS.LastIndexOf(",") = ScontoTotaleS.Length - 2 Then
+                If ScontoTotale.ToString.LastIndexOf(",") = ScontoTotale.ToString.Length - 2 Then
                     NSpazi = 10
                     Accodamento = "0"
                 ElseIf ScontoTotaleS.LastIndexOf(",") = ScontoTotaleS.Length - 1 Then
@@ -474,7 +474,7 @@ Partial Public Class zModRicevutaFiscale
             ImpTotale = ImpImp1 + ImpImp2 + ImpImp3 + ImpImp4
             ImpTotaleS = ImpTotale.ToString.Substring(0, ImpTotale.ToString.IndexOf(",") + 2)
             If UBound(Split(CStr(ImpTotale), ",", -1, CompareMethod.Binary)) = 1 Then
-                If ImpTotaleS.LastIndexOf(",") = ImpTotaleS.Length - 2 Then
+                If ImpTotale.ToString.LastIndexOf(",") = ImpTotale.ToString.Length - 2 Then
                     NSpazi = 10
                     Accodamento = "0"
                 ElseIf ImpTotaleS.LastIndexOf(",") = ImpTotaleS.Length - 1 Then
@@ -491,9 +491,9 @@ Partial Public Class zModRicevutaFiscale
 
             'imponibile netto con le spese
             ImpNetto = ImpTotale - ScontoTotale + TextBox15.Text * 1 + TextBox16.Text * 1 + TextBox17.Text * 1
-            ImpNettoS = ImpNetto.ToString.Substring(0, ImpNettoS.ToString.IndexOf(",") + 2)
+            ImpNettoS = ImpNetto.ToString.Substring(0, ImpNetto.ToString.IndexOf(",") + 2)
             If UBound(Split(CStr(ImpNetto), ",", -1, CompareMethod.Binary)) = 1 Then
-                If ImpNettoS.LastIndexOf(",") = ImpNettoS.Length - 2 Then
+                If ImpNetto.ToString.LastIndexOf(",") = ImpNetto.ToString.Length - 2 Then
                     NSpazi = 10
                     Accodamento = "0"
                 ElseIf ImpNettoS.LastIndexOf(",") = ImpNettoS.Length - 1 Then
@@ -512,7 +512,7 @@ Partial Public Class zModRicevutaFiscale
             IVATotale = IVAImp1 + IVAImp2 + IVAImp3 + IVAImp4
             IvaTotaleS = IVATotale.ToString.Substring(0, IVATotale.ToString.IndexOf(",") + 2)
             If UBound(Split(CStr(IVATotale), ",", -1, CompareMethod.Binary)) = 1 Then
-                If IvaTotaleS.LastIndexOf(",") = IvaTotaleS.Length - 2 Then
+                If IVATotale.ToString.LastIndexOf(",") = IVATotale.ToString.Length - 2 Then
                     NSpazi = 10
                     Accodamento = "0"
                 ElseIf IvaTotaleS.LastIndexOf(",") = IvaTotaleS.Length - 1 Then
