@@ -294,9 +294,7 @@ Err_Line:   ' Error-handling routines.
                 End If
                 DataGridView1.Rows(i).Cells(7).Value = objReaderrighefattura2(7)
                 a10 = objReaderrighefattura2(4) * objReaderrighefattura2(5) - objReaderrighefattura2(7) + (objReaderrighefattura2(4) * objReaderrighefattura2(5) - objReaderrighefattura2(7)) * objReaderrighefattura2(6) 'totale imponibile 
-                ' Int rounds down, so a cell-7 amount from 0 up to below 1, such as 0.8, gives 0
-                ' and takes the Else branch.
-                If Int(DataGridView1.Rows(i).Cells(7).Value) <> 0 Then
+                If CDbl(DataGridView1.Rows(i).Cells(7).Value) <> 0 Then
                     a11 = a13
                     a12 = DataGridView1.Rows(i).Cells(7).Value
                     a10 = DataGridView1.Rows(i).Cells(1).Value
