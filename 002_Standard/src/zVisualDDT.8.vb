@@ -72,7 +72,7 @@ Partial Public Class zVisualDDT
             DataGridView1.Rows(u).Cells(7).Value = myreader1.Item(7)
             inc = myreader1.Item(4) * myreader1.Item(5) - myreader1.Item(7) + (myreader1.Item(4) * myreader1.Item(5) - myreader1.Item(7)) * myreader1.Item(6)
 
-            If Int(DataGridView1.Rows(u).Cells(7).Value) <> 0 Then
+            If CDbl(DataGridView1.Rows(u).Cells(7).Value) <> 0 Then
 
 
                 Dim prezzounit, sconto, totrigapiscont, somma As Double
@@ -114,9 +114,9 @@ Partial Public Class zVisualDDT
 
 
             Else
-                Dim IVA As Integer
+                Dim IVA As Integer = 0
                 ' A zero rate is stored as "0" in cell 6, which matches none of these cases. IVA
-                ' then keeps its default of 0, as it does for any rate not listed.
+                ' then stays at the 0 that each line starts with, as for any rate not listed.
                 Select Case DataGridView1.Rows(u).Cells(6).Value.ToString
                     Case "Esente"
                         IVA = 0
