@@ -358,7 +358,7 @@ Partial Public Class zVisualFattura
                     ' and it prints 12,00. This relies on the comma as the decimal separator.
                     Deci1 = IIva_M.ToString.Substring(0, IIva_M.ToString.IndexOf(",") + 2)
                     If UBound(Split(IIva_M, ",")) = 1 Then
-                        If Deci1.LastIndexOf(",") = Deci1.Length - 2 Then
+                        If IIva_M.ToString.LastIndexOf(",") = IIva_M.ToString.Length - 2 Then
                             X = 10
                             Query = "0"
                         ElseIf Deci1.LastIndexOf(",") = Deci1.Length - 1 Then
@@ -383,7 +383,7 @@ Partial Public Class zVisualFattura
 
                     Deci1 = IVA_M.ToString.Substring(0, IVA_M.ToString.IndexOf(",") + 2)
                     If UBound(Split(IVA_M, ",")) = 1 Then
-                        If Deci1.LastIndexOf(",") = Deci1.Length - 2 Then
+                        If IVA_M.ToString.LastIndexOf(",") = IVA_M.ToString.Length - 2 Then
                             X = 10
                             Query = "0"
                         ElseIf Deci1.LastIndexOf(",") = Deci1.Length - 1 Then
@@ -399,7 +399,7 @@ Partial Public Class zVisualFattura
                     e.Graphics.DrawString(IVA_M & Query, Font1, Brushes.Black, 300 - (Int(IVA_M.ToString.Length) * 5) + X, 873)
                     Deci1 = IIva_S.ToString.Substring(0, IIva_S.ToString.IndexOf(",") + 2)
                     If UBound(Split(IIva_S, ",")) = 1 Then
-                        If Deci1.LastIndexOf(",") = Deci1.Length - 2 Then
+                        If IIva_S.ToString.LastIndexOf(",") = IIva_S.ToString.Length - 2 Then
                             X = 10
                             Query = "0"
                         ElseIf Deci1.LastIndexOf(",") = Deci1.Length - 1 Then
@@ -420,7 +420,7 @@ Partial Public Class zVisualFattura
 
                     Deci2 = IVA_S.ToString.Substring(0, IVA_S.ToString.IndexOf(",") + 2)
                     If UBound(Split(IVA_S, ",")) = 1 Then
-                        If Deci2.LastIndexOf(",") = Deci2.Length - 2 Then
+                        If IVA_S.ToString.LastIndexOf(",") = IVA_S.ToString.Length - 2 Then
                             X = 10
                             Query = "0"
                         ElseIf Deci2.LastIndexOf(",") = Deci2.Length - 1 Then
@@ -436,7 +436,7 @@ Partial Public Class zVisualFattura
                     e.Graphics.DrawString(IVA_S & Query, Font1, Brushes.Black, 300 - (Int(Deci2.ToString.Length) * 5) + X, 895)
                     Deci1 = Imp_M.ToString.Substring(0, Imp_M.ToString.IndexOf(",") + 2)
                     If UBound(Split(Imp_M, ",")) = 1 Then
-                        If Deci1.LastIndexOf(",") = Deci1.Length - 2 Then
+                        If Imp_M.ToString.LastIndexOf(",") = Imp_M.ToString.Length - 2 Then
                             X = 10
                             Query = "0"
                         ElseIf Deci1.LastIndexOf(",") = Deci1.Length - 1 Then
@@ -457,7 +457,7 @@ Partial Public Class zVisualFattura
 
                     Deci2 = IVA_Imp_M.ToString.Substring(0, IVA_Imp_M.ToString.IndexOf(",") + 2)
                     If UBound(Split(IVA_Imp_M, ",")) = 1 Then
-                        If Deci2.LastIndexOf(",") = Deci2.Length - 2 Then
+                        If IVA_Imp_M.ToString.LastIndexOf(",") = IVA_Imp_M.ToString.Length - 2 Then
                             X = 10
                             Query = "0"
                         ElseIf Deci2.LastIndexOf(",") = Deci2.Length - 1 Then
@@ -473,7 +473,7 @@ Partial Public Class zVisualFattura
                     e.Graphics.DrawString(IVA_Imp_M & Query, Font1, Brushes.Black, 300 - (Int(Deci2.ToString.Length) * 5) + X, 917)
                     Deci1 = Imp_S.ToString.Substring(0, Imp_S.ToString.IndexOf(",") + 2)
                     If UBound(Split(Deci1, ",")) = 1 Then
-                        If Deci1.LastIndexOf(",") = Deci1.Length - 2 Then
+                        If Imp_S.ToString.LastIndexOf(",") = Imp_S.ToString.Length - 2 Then
                             X = 10
                             Query = "0"
                         ElseIf Deci1.LastIndexOf(",") = Deci1.Length - 1 Then
@@ -493,7 +493,7 @@ Partial Public Class zVisualFattura
                     IVA_Imp_S = Math.Round(IVA_Imp_S, 2, MidpointRounding.AwayFromZero)
                     Deci2 = IVA_Imp_S.ToString.Substring(0, IVA_Imp_S.ToString.IndexOf(",") + 2)
                     If UBound(Split(IVA_Imp_S, ",")) = 1 Then
-                        If Deci2.LastIndexOf(",") = Deci2.Length - 2 Then
+                        If IVA_Imp_S.ToString.LastIndexOf(",") = IVA_Imp_S.ToString.Length - 2 Then
                             X = 10
                             Query = "0"
                         ElseIf Deci2.LastIndexOf(",") = Deci2.Length - 1 Then
@@ -518,7 +518,7 @@ Partial Public Class zVisualFattura
             Iva_SQ = imp_SQ + Iva_MQ + IimP_MQ + Iva_MR
             Deci1 = Iva_SQ.ToString.Substring(0, Iva_SQ.ToString.IndexOf(",") + 2)
             If UBound(Split(Iva_SQ, ",")) = 1 Then
-                If Deci1.LastIndexOf(",") = Deci1.Length - 2 Then
+                If Iva_SQ.ToString.LastIndexOf(",") = Iva_SQ.ToString.Length - 2 Then
                     X = 10
                     Query = "0"
                 ElseIf Deci1.LastIndexOf(",") = Deci1.Length - 1 Then
@@ -537,7 +537,7 @@ Partial Public Class zVisualFattura
             Dim tot_Imposta As Object = IIva_M + IIva_S + Imp_M + Imp_S
             Deci2 = tot_Imposta.ToString.Substring(0, tot_Imposta.ToString.IndexOf(",") + 2)
             If UBound(Split(tot_Imposta, ",")) = 1 Then
-                If Deci2.LastIndexOf(",") = Deci2.Length - 2 Then
+                If tot_Imposta.ToString.LastIndexOf(",") = tot_Imposta.ToString.Length - 2 Then
                     X = 10
                     Query = "0"
                 ElseIf Deci2.LastIndexOf(",") = Deci2.Length - 1 Then
@@ -555,9 +555,9 @@ Partial Public Class zVisualFattura
             ' Multiplying by 1 turns the three text box amounts into numbers. The text is read
             ' with the current culture's decimal separator.
             Dim TotDoc As Double = tot_Imposta - Iva_SQ + (TextBox15.Text * 1) + (TextBox16.Text * 1) + (TextBox17.Text * 1)
-            DeciTot = TotDoc.ToString.Substring(0, DeciTot.ToString.IndexOf(",") + 2)
+            DeciTot = TotDoc.ToString.Substring(0, TotDoc.ToString.IndexOf(",") + 2)
             If UBound(Split(TotDoc, ",")) = 1 Then
-                If DeciTot.LastIndexOf(",") = DeciTot.Length - 2 Then
+                If TotDoc.ToString.LastIndexOf(",") = TotDoc.ToString.Length - 2 Then
                     X = 10
                     Query = "0"
                 ElseIf DeciTot.LastIndexOf(",") = DeciTot.Length - 1 Then
@@ -576,7 +576,7 @@ Partial Public Class zVisualFattura
             Dim Totapag As Double = IVA_M + IVA_S + IVA_Imp_M + IVA_Imp_S
             Deci2 = Totapag.ToString.Substring(0, Totapag.ToString.IndexOf(",") + 2)
             If UBound(Split(Totapag, ",")) = 1 Then
-                If Deci2.LastIndexOf(",") = Deci2.Length - 2 Then
+                If Totapag.ToString.LastIndexOf(",") = Totapag.ToString.Length - 2 Then
                     X = 10
                     Query = "0"
                 ElseIf Deci2.LastIndexOf(",") = Deci2.Length - 1 Then
