@@ -367,10 +367,7 @@ errorHandler:
 
                 DataGridView1.Rows(k).Cells(7).Value = rec1.Item(7)
                 PAR = rec1.Item(4) * rec1.Item(5) - rec1.Item(7) + (rec1.Item(4) * rec1.Item(5) - rec1.Item(7)) * rec1.Item(6)
-                ' Int rounds down, so a line amount in column 7 below 1 (e.g. 0.50) goes to the
-                ' Else branch, where it is subtracted from the unit price and so counts once per
-                ' unit.
-                If Int(DataGridView1.Rows(k).Cells(7).Value) <> 0 Then
+                If CDbl(DataGridView1.Rows(k).Cells(7).Value) <> 0 Then
 
                     Dim PrezzoArticolo As Double
                     Dim PrezzoSconto As Double
