@@ -477,9 +477,9 @@ Partial Public Class zVisualFatturaR
             ' empty or non-numeric box raises an error that jumps to Err_PrintDocument. For
             ' example, 500 - 20 + 5 + 0 + 0 = 485.
             Dim TOTALEDADOC As Double = TOTDOC - TV + CDbl(TextBox15.Text) * 1 + CDbl(TextBox16.Text) * 1 + CDbl(TextBox17.Text) * 1
-            DDOC = TOTALEDADOC.ToString.Substring(0, DDOC.ToString.IndexOf(",") + 2)
+            DDOC = TOTALEDADOC.ToString.Substring(0, TOTALEDADOC.ToString.IndexOf(",") + 2)
             If UBound(Split(TOTALEDADOC, ",")) = 1 Then
-                If DDOC.LastIndexOf(",") = (DDOC.Length - 2) Then
+                If TOTALEDADOC.ToString.LastIndexOf(",") = (TOTALEDADOC.ToString.Length - 2) Then
                     Cont = 10
                     Docimporto = "0"
                 ElseIf DDOC.LastIndexOf(",") = (DDOC.Length - 1) Then
