@@ -395,7 +395,7 @@ Errore:
                 '##########################################################################################
                 '##############CALCOLO SCORPORO IVA############################################################
 
-                If (Int(DataGridView1.Rows(i).Cells(7).Value) <> 0) Then
+                If (CDbl(DataGridView1.Rows(i).Cells(7).Value) <> 0) Then
 
                     Dim Prima, Cassa, Quantita, Resto As Double
                     Dim IVAint As Integer
