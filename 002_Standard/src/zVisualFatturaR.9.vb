@@ -257,7 +257,7 @@ Partial Public Class zVisualFatturaR
                     ' kept.
                     Icon = tAA.ToString.Substring(0, tAA.ToString.IndexOf(",") + 2)
                     If UBound(Split(tAA, ",")) = 1 Then
-                        If Icon.LastIndexOf(",") = Icon.Length - 2 Then
+                        If tAA.ToString.LastIndexOf(",") = tAA.ToString.Length - 2 Then
                             esValVariabileNew = 10
                             argomento = "0"
                         Else
@@ -282,7 +282,7 @@ Partial Public Class zVisualFatturaR
                     e.Graphics.DrawString(tESA & ",00", boldFont10, Brushes.Black, 300 - Int(tESA.ToString.Length * 5) + esValVariabileNew, 873)
                     Isit = tAB.ToString.Substring(0, tAB.ToString.IndexOf(",") + 2)
                     If UBound(Split(tAB, ",")) = 1 Then
-                        If Isit.LastIndexOf(",") = Isit.Length - 2 Then
+                        If tAB.ToString.LastIndexOf(",") = tAB.ToString.Length - 2 Then
                             esValVariabileNew = 10
                             argomento = "0"
                         Else
@@ -308,7 +308,7 @@ Partial Public Class zVisualFatturaR
                     Sconto = tESB.ToString.Substring(0, tESB.ToString.IndexOf(",") + 2)
 
                     If UBound(Split(tESB, ",")) = 1 Then
-                        If Sconto.LastIndexOf(",") = Sconto.Length - 2 Then
+                        If tESB.ToString.LastIndexOf(",") = tESB.ToString.Length - 2 Then
                             esValVariabileNew = 10
                             argomento = "0"
                         Else
@@ -328,7 +328,7 @@ Partial Public Class zVisualFatturaR
 
                     Isit = tAC.ToString.Substring(0, tAC.ToString.IndexOf(",") + 2)
                     If UBound(Split(tAC, ",")) = 1 Then
-                        If Isit.LastIndexOf(",") = Isit.Length - 2 Then
+                        If tAC.ToString.LastIndexOf(",") = tAC.ToString.Length - 2 Then
                             esValVariabileNew = 10
                             argomento = "0"
                         Else
@@ -352,7 +352,7 @@ Partial Public Class zVisualFatturaR
                     Sconto = tESC.ToString.Substring(0, tESC.ToString.IndexOf(",") + 2)
 
                     If UBound(Split(tESC, ",")) = 1 Then
-                        If Sconto.LastIndexOf(",") = Sconto.Length - 2 Then
+                        If tESC.ToString.LastIndexOf(",") = tESC.ToString.Length - 2 Then
                             esValVariabileNew = 10
                             argomento = "0"
                         Else
@@ -372,7 +372,7 @@ Partial Public Class zVisualFatturaR
 
                     Isit = tAD.ToString.Substring(0, tAD.ToString.IndexOf(",") + 2)
                     If UBound(Split(Isit, ",")) = 1 Then
-                        If Isit.LastIndexOf(",") = Isit.Length - 2 Then
+                        If tAD.ToString.LastIndexOf(",") = tAD.ToString.Length - 2 Then
                             esValVariabileNew = 10
                             argomento = "0"
                         Else
@@ -398,7 +398,7 @@ Partial Public Class zVisualFatturaR
                     Sconto = tESD.ToString.Substring(0, tESD.ToString.IndexOf(",") + 2)
 
                     If UBound(Split(tESD, ",")) = 1 Then
-                        If Sconto.LastIndexOf(",") = Sconto.Length - 2 Then
+                        If tESD.ToString.LastIndexOf(",") = tESD.ToString.Length - 2 Then
                             esValVariabileNew = 10
                             argomento = "0"
                         Else
@@ -423,7 +423,7 @@ Partial Public Class zVisualFatturaR
             tBT = tBA + tBB + tBC + tBD
             situa = tBT.ToString.Substring(0, tBT.ToString.IndexOf(",") + 2)
             If UBound(Split(tBT, ",")) = 1 Then
-                If situa.LastIndexOf(",") = situa.Length - 2 Then
+                If tBT.ToString.LastIndexOf(",") = tBT.ToString.Length - 2 Then
                     esValVariabileNew = 10
                     argomento = "0"
                 Else
@@ -447,7 +447,7 @@ Partial Public Class zVisualFatturaR
 
             situa1 = imp.ToString.Substring(0, imp.ToString.IndexOf(",") + 2)
             If UBound(Split(imp, ",")) = 1 Then
-                If situa1.LastIndexOf(",") = situa1.Length - 2 Then
+                If imp.ToString.LastIndexOf(",") = imp.ToString.Length - 2 Then
                     esValVariabileNew = 10
                     argomento = "0"
                 Else
@@ -471,9 +471,9 @@ Partial Public Class zVisualFatturaR
             redd = (imp - tBT) + (CDbl(TextBox15.Text) * 1) + (CDbl(TextBox16.Text) * 1) + (CDbl(TextBox17.Text) * 1)
 
             Dim docum As Double
-            situa2 = redd.ToString.Substring(0, situa2.ToString.IndexOf(",") + 2)
+            situa2 = redd.ToString.Substring(0, redd.ToString.IndexOf(",") + 2)
             If UBound(Split(redd, ",")) = 1 Then
-                If situa2.LastIndexOf(",") = situa2.Length - 2 Then
+                If redd.ToString.LastIndexOf(",") = redd.ToString.Length - 2 Then
                     esValVariabileNew = 10
                     argomento = "0"
                 Else
@@ -496,7 +496,7 @@ Partial Public Class zVisualFatturaR
 
             situazione2 = docum.ToString.Substring(0, docum.ToString.IndexOf(",") + 2)
             If UBound(Split(docum, ",")) = 1 Then
-                If situazione2.LastIndexOf(",") = situazione2.Length - 2 Then
+                If docum.ToString.LastIndexOf(",") = docum.ToString.Length - 2 Then
                     esValVariabileNew = 10
                     argomento = "0"
                 Else
