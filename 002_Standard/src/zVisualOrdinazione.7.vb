@@ -488,9 +488,7 @@ ErrorHandler:
             DataGridView1.Rows(Y).Cells(7).Value = dbReader2(7)
             PrezzoNETTO = (dbReader2(4) * dbReader2(5)) - dbReader2(7) + (((dbReader2(4) * dbReader2(5)) - dbReader2(7)) * dbReader2(6))
 
-            ' Int truncates, so a discount below 1, such as 0.5, takes the plain branch below,
-            ' where it is subtracted per unit.
-            If Int(DataGridView1.Rows(Y).Cells(7).Value) <> 0 Then
+            If CDbl(DataGridView1.Rows(Y).Cells(7).Value) <> 0 Then
                 'sconto merce
                 Inuovoprezzo = X
                 Dim SCM As Double = DataGridView1.Rows(Y).Cells(7).Value
