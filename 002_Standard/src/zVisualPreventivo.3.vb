@@ -282,7 +282,7 @@ Partial Public Class zVisualPreventivo
                     Tot = iva1.ToString.Substring(0, iva1.ToString.IndexOf(",") + 2)
 
                     If UBound(Split(iva1, ",")) = 1 Then
-                        If Tot.LastIndexOf(",") = Tot.Length - 2 Then
+                        If iva1.ToString.LastIndexOf(",") = iva1.ToString.Length - 2 Then
                             x = 10
                             y = "0"
                         ElseIf Tot.LastIndexOf(",") = Tot.Length - 1 Then
@@ -308,7 +308,7 @@ Partial Public Class zVisualPreventivo
 
                     Tota = iva2.ToString.Substring(0, iva2.ToString.IndexOf(",") + 2)
                     If UBound(Split(iva2, ",")) = 1 Then
-                        If Tota.LastIndexOf(",") = Tota.Length - 2 Then
+                        If iva2.ToString.LastIndexOf(",") = iva2.ToString.Length - 2 Then
                             x = 10
                             y = "0"
                         ElseIf Tota.LastIndexOf(",") = Tota.Length - 1 Then
@@ -334,7 +334,7 @@ Partial Public Class zVisualPreventivo
 
                     Tota1 = totIva2.ToString.Substring(0, totIva2.ToString.IndexOf(",") + 2)
                     If UBound(Split(totIva2, ",")) = 1 Then
-                        If Tota1.LastIndexOf(",") = Tota1.Length - 2 Then
+                        If totIva2.ToString.LastIndexOf(",") = totIva2.ToString.Length - 2 Then
                             x = 10
                             y = "0"
                         ElseIf Tota1.LastIndexOf(",") = Tota1.Length - 1 Then
@@ -351,7 +351,7 @@ Partial Public Class zVisualPreventivo
 
                     Tota4 = iva3.ToString.Substring(0, iva3.ToString.IndexOf(",") + 2)
                     If UBound(Split(iva3, ",")) = 1 Then
-                        If Tota4.LastIndexOf(",") = Tota4.Length - 2 Then
+                        If iva3.ToString.LastIndexOf(",") = iva3.ToString.Length - 2 Then
                             x = 10
                             y = "0"
                         ElseIf Tota4.LastIndexOf(",") = Tota4.Length - 1 Then
@@ -375,7 +375,7 @@ Partial Public Class zVisualPreventivo
 
                     Tota2 = totIva3.ToString.Substring(0, totIva3.ToString.IndexOf(",") + 2)
                     If UBound(Split(totIva3, ",")) = 1 Then
-                        If Tota2.LastIndexOf(",") = Tota2.Length - 2 Then
+                        If totIva3.ToString.LastIndexOf(",") = totIva3.ToString.Length - 2 Then
                             x = 10
                             y = "0"
                         ElseIf Tota2.LastIndexOf(",") = Tota2.Length - 1 Then
@@ -394,7 +394,7 @@ Partial Public Class zVisualPreventivo
 
 
                     If UBound(Split(Tota3, ",")) = 1 Then
-                        If Tota3.LastIndexOf(",") = Tota3.Length - 2 Then
+                        If iva4.ToString.LastIndexOf(",") = iva4.ToString.Length - 2 Then
                             x = 10
                             y = "0"
                         ElseIf Tota3.LastIndexOf(",") = Tota3.Length - 1 Then
@@ -419,7 +419,7 @@ Partial Public Class zVisualPreventivo
 
                     Tota5 = totIva4.ToString.Substring(0, totIva4.ToString.IndexOf(",") + 2)
                     If UBound(Split(totIva4, ",")) = 1 Then
-                        If Tota5.LastIndexOf(",") = Tota5.Length - 2 Then
+                        If totIva4.ToString.LastIndexOf(",") = totIva4.ToString.Length - 2 Then
                             x = 10
                             y = "0"
                         ElseIf Tota5.LastIndexOf(",") = Tota5.Length - 1 Then
@@ -445,7 +445,7 @@ Partial Public Class zVisualPreventivo
 
             RisTot = Arr0.ToString.Substring(0, Arr0.ToString.IndexOf(",") + 2)
             If UBound(Split(Arr0, ",")) = 1 Then
-                If RisTot.LastIndexOf(",") = RisTot.Length - 2 Then
+                If Arr0.ToString.LastIndexOf(",") = Arr0.ToString.Length - 2 Then
                     x = 10
                     y = "0"
                 ElseIf RisTot.LastIndexOf(",") = RisTot.Length - 1 Then
@@ -465,7 +465,7 @@ Partial Public Class zVisualPreventivo
             A = ris.ToString.Substring(0, ris.ToString.IndexOf(",") + 2)
 
             If UBound(Split(ris, ",")) = 1 Then
-                If A.LastIndexOf(",") = A.Length - 2 Then
+                If ris.ToString.LastIndexOf(",") = ris.ToString.Length - 2 Then
                     x = 10
                     y = "0"
                 ElseIf A.LastIndexOf(",") = A.Length - 1 Then
@@ -487,10 +487,10 @@ Partial Public Class zVisualPreventivo
             ' box raises an error, which jumps to EsciDati.
             TotDoc = (ris - Arr0) + (TextBox15.Text * 1) + (TextBox16.Text * 1) + (TextBox17.Text * 1)
 
-            S = TotDoc.ToString.Substring(0, S.ToString.IndexOf(",") + 2)
+            S = TotDoc.ToString.Substring(0, TotDoc.ToString.IndexOf(",") + 2)
 
             If UBound(Split(TotDoc, ",")) = 1 Then
-                If S.LastIndexOf(",") = S.Length - 2 Then
+                If TotDoc.ToString.LastIndexOf(",") = TotDoc.ToString.Length - 2 Then
                     x = 10
                     y = "0"
                 ElseIf S.LastIndexOf(",") = S.Length - 1 Then
@@ -515,7 +515,7 @@ Partial Public Class zVisualPreventivo
             TotV = vIVA.ToString.Substring(0, vIVA.ToString.IndexOf(",") + 2)
 
             If UBound(Split(vIVA, ",")) = 1 Then
-                If TotV.LastIndexOf(",") = TotV.Length - 2 Then
+                If vIVA.ToString.LastIndexOf(",") = vIVA.ToString.Length - 2 Then
                     x = 10
                     y = "0"
                 ElseIf TotV.LastIndexOf(",") = TotV.Length - 1 Then
