@@ -357,9 +357,7 @@ errHandler:
             DataGridView1.Rows(i).Cells(7).Value = objReader(7)
             art = objReader(4) * objReader(5) - objReader(7) + ((objReader(4) * objReader(5) - objReader(7)) * objReader(6))
 
-            ' Int drops the fraction, so a cell 7 amount below 1 (for example 0.5) takes the Else
-            ' branch.
-            If Int(DataGridView1.Rows(i).Cells(7).Value) <> 0 Then
+            If CDbl(DataGridView1.Rows(i).Cells(7).Value) <> 0 Then
 
                 Simportoart = siva
                 Sarti = DataGridView1.Rows(i).Cells(7).Value
