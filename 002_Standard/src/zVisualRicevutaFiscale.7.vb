@@ -344,9 +344,7 @@ Partial Public Class zVisualRicevutaFiscale
                 '*** Visualizzazione NETTO A PAGARE ***
                 DataGridView1.Rows(a).Cells(7).Value = sqlFV0(7)
                 UNITA = sqlFV0(4) * sqlFV0(5) - sqlFV0(7) + ((sqlFV0(4) * sqlFV0(5) - sqlFV0(7)) * sqlFV0(6)) '' SCONTO
-                ' Int floors, so a net amount between 0 and 1, such as 0.5, counts as zero and
-                ' takes the second formula.
-                If Int(DataGridView1.Rows(a).Cells(7).Value) <> 0 Then
+                If CDbl(DataGridView1.Rows(a).Cells(7).Value) <> 0 Then
 
                     Dim X0, Y0, NP As Double
                     Dim PER, VPCNP, TOTNP As Integer
