@@ -284,7 +284,7 @@ Partial Public Class zVisualRicevutaFiscale
                     ' x to keep the right edge in place.
                     Str1 = Imponibile1.ToString.Substring(0, Imponibile1.ToString.IndexOf(",") + 2)
                     If UBound(Split(Imponibile1, ",")) = 1 Then
-                        If Str1.LastIndexOf(",") = Str1.Length - 2 Then
+                        If Imponibile1.ToString.LastIndexOf(",") = Imponibile1.ToString.Length - 2 Then
                             Col = 10
                             Virgola = "0"
                         ElseIf Str1.LastIndexOf(",") = Str1.Length - 1 Then
@@ -310,7 +310,7 @@ Partial Public Class zVisualRicevutaFiscale
 
                     Str2 = Imponibile2.ToString.Substring(0, Imponibile2.ToString.IndexOf(",") + 2)
                     If UBound(Split(Imponibile2, ",")) = 1 Then
-                        If Str2.LastIndexOf(",") = Str2.Length - 2 Then
+                        If Imponibile2.ToString.LastIndexOf(",") = Imponibile2.ToString.Length - 2 Then
                             Col = 10
                             Virgola = "0"
                         ElseIf Str2.LastIndexOf(",") = Str2.Length - 1 Then
@@ -337,7 +337,7 @@ Partial Public Class zVisualRicevutaFiscale
                     StrImposta2 = Imposta2.ToString.Substring(0, Imposta2.ToString.IndexOf(",") + 2)
 
                     If UBound(Split(Imposta2, ",")) = 1 Then
-                        If StrImposta2.LastIndexOf(",") = StrImposta2.Length - 2 Then
+                        If Imposta2.ToString.LastIndexOf(",") = Imposta2.ToString.Length - 2 Then
                             Col = 10
                             Virgola = "0"
                         ElseIf StrImposta2.LastIndexOf(",") = StrImposta2.Length - 1 Then
@@ -355,7 +355,7 @@ Partial Public Class zVisualRicevutaFiscale
 
                     Str3 = Imponibile3.ToString.Substring(0, Imponibile3.ToString.IndexOf(",") + 2)
                     If UBound(Split(Imponibile3, ",")) = 1 Then
-                        If Str3.LastIndexOf(",") = Str3.Length - 2 Then
+                        If Imponibile3.ToString.LastIndexOf(",") = Imponibile3.ToString.Length - 2 Then
                             Col = 10
                             Virgola = "0"
                         ElseIf Str3.LastIndexOf(",") = Str3.Length - 1 Then
@@ -375,7 +375,7 @@ Partial Public Class zVisualRicevutaFiscale
                     Imposta3 = Math.Round(Imposta3, 2, MidpointRounding.AwayFromZero)
                     StrImposta3 = Imposta3.ToString.Substring(0, Imposta3.ToString.IndexOf(",") + 2)
                     If UBound(Split(Imposta3, ",")) = 1 Then
-                        If StrImposta3.LastIndexOf(",") = StrImposta3.Length - 2 Then
+                        If Imposta3.ToString.LastIndexOf(",") = Imposta3.ToString.Length - 2 Then
                             Col = 10
                             Virgola = "0"
                         ElseIf StrImposta3.LastIndexOf(",") = StrImposta3.Length - 1 Then
@@ -393,7 +393,7 @@ Partial Public Class zVisualRicevutaFiscale
 
                     Str4 = Imponibile4.ToString.Substring(0, Imponibile4.ToString.IndexOf(",") + 2)
                     If UBound(Split(Str4, ",")) = 1 Then
-                        If Str4.LastIndexOf(",") = Str4.Length - 2 Then
+                        If Imponibile4.ToString.LastIndexOf(",") = Imponibile4.ToString.Length - 2 Then
                             Col = 10
                             Virgola = "0"
                         ElseIf Str4.LastIndexOf(",") = Str4.Length - 1 Then
@@ -413,7 +413,7 @@ Partial Public Class zVisualRicevutaFiscale
                     Imposta4 = Math.Round(Imposta4, 2, MidpointRounding.AwayFromZero)
                     StrImposta4 = Imposta4.ToString.Substring(0, Imposta4.ToString.IndexOf(",") + 2)
                     If UBound(Split(Imposta4, ",")) = 1 Then
-                        If StrImposta4.LastIndexOf(",") = StrImposta4.Length - 2 Then
+                        If Imposta4.ToString.LastIndexOf(",") = Imposta4.ToString.Length - 2 Then
                             Col = 10
                             Virgola = "0"
                         ElseIf StrImposta4.LastIndexOf(",") = StrImposta4.Length - 1 Then
@@ -438,7 +438,7 @@ Partial Public Class zVisualRicevutaFiscale
 
             StrImposte = ImposteTOT.ToString.Substring(0, ImposteTOT.ToString.IndexOf(",") + 2)
             If UBound(Split(ImposteTOT, ",")) = 1 Then
-                If StrImposte.LastIndexOf(",") = StrImposte.Length - 2 Then
+                If ImposteTOT.ToString.LastIndexOf(",") = ImposteTOT.ToString.Length - 2 Then
                     Col = 10
                     Virgola = "0"
                 ElseIf StrImposte.LastIndexOf(",") = StrImposte.Length - 1 Then
@@ -457,7 +457,7 @@ Partial Public Class zVisualRicevutaFiscale
             TOT = Imponibile1 + Imponibile2 + Imponibile3 + Imponibile4
             StrTot = TOT.ToString.Substring(0, TOT.ToString.IndexOf(",") + 2)
             If UBound(Split(TOT, ",")) = 1 Then
-                If StrTot.LastIndexOf(",") = StrTot.Length - 2 Then
+                If TOT.ToString.LastIndexOf(",") = TOT.ToString.Length - 2 Then
                     Col = 10
                     Virgola = "0"
                 ElseIf StrTot.LastIndexOf(",") = StrTot.Length - 1 Then
@@ -477,9 +477,9 @@ Partial Public Class zVisualRicevutaFiscale
             ' raises an error and jumps to Errore, so nothing after this point is printed.
             TOTFATTURA = TOT - ImposteTOT + TextBox15.Text * 1 + TextBox16.Text * 1 + TextBox17.Text * 1
 
-            StrTotFattura = TOTFATTURA.ToString.Substring(0, StrTotFattura.ToString.IndexOf(",") + 2)
+            StrTotFattura = TOTFATTURA.ToString.Substring(0, TOTFATTURA.ToString.IndexOf(",") + 2)
             If UBound(Split(TOTFATTURA, ",")) = 1 Then
-                If StrTotFattura.LastIndexOf(",") = StrTotFattura.Length - 2 Then
+                If TOTFATTURA.ToString.LastIndexOf(",") = TOTFATTURA.ToString.Length - 2 Then
                     Col = 10
                     Virgola = "0"
                 ElseIf StrTotFattura.LastIndexOf(",") = StrTotFattura.Length - 1 Then
@@ -500,7 +500,7 @@ Partial Public Class zVisualRicevutaFiscale
             StrImponibileTot = IMPONIBILETOT.ToString.Substring(0, IMPONIBILETOT.ToString.IndexOf(",") + 2)
 
             If UBound(Split(IMPONIBILETOT, ",")) = 1 Then
-                If StrImponibileTot.LastIndexOf(",") = StrImponibileTot.Length - 2 Then
+                If IMPONIBILETOT.ToString.LastIndexOf(",") = IMPONIBILETOT.ToString.Length - 2 Then
                     Col = 10
                     Virgola = "0"
                 ElseIf StrImponibileTot.LastIndexOf(",") = StrImponibileTot.Length - 1 Then
