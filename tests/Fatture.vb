@@ -325,6 +325,35 @@ Public Class Fatture
         Assert.GreaterOrEqual(pdf.Length, 1, "PDF")
     End Sub
 
+    ' Lista Fatture: an invoice row of 2 × 100 at 22 % with a discount of 0,50 is shown with its VAT on the
+    ' price less the discount, 243,39, as a discount of one or more is.
+    <Test>
+    Public Sub VisualFatturaMostraUnoScontoSottoUno()
+        ListaFattureConSconto(False)
+    End Sub
+
+    <Test>
+    Public Sub zVisualFatturaMostraUnoScontoSottoUno()
+        ListaFattureConSconto(True)
+    End Sub
+
+    Private Sub ListaFattureConSconto(ByVal remoto As Boolean)
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Try
+            Dim form As Form = ApriLavoro(principale, remoto, messaggi, DatiSocietari & DueClienti & Tabelle & UnaFattura.Replace("0.22,0,'',100", "0.22,0.5,'',100"), "ToolStripMenuItem15", "VisualFattura")
+            Dim lista As DataGridView = Casella(form, "DataGridView4")
+            lista.CurrentCell = lista.Rows(0).Cells(0)
+            Invoca(lista, "OnMouseClick", New MouseEventArgs(MouseButtons.Left, 1, 10, 30, 0))
+            Dim righe As DataGridView = Casella(form, "DataGridView1")
+            Assert.AreEqual("Montatura|243,39", String.Join("|", {3, 8}.Select(Function(c) righe.Rows(0).Cells(c).Value.ToString())))
+            Assert.AreEqual(0, messaggi.Count, String.Join(" / ", messaggi))
+        Finally
+            Esci(principale)
+        End Try
+        NessunErrore()
+    End Sub
+
     ' Registra Fattura Ricevuta: the second supplier picked and its data opened (Modifica Dati Fornitore, on
     ' the supplier picked in the register), two rows, the supplier's own number and the payment given, then
     ' EMETTI FATTURA: header, supplier, rows and rates written under register number 1 of the year, and
