@@ -376,7 +376,7 @@ Partial Public Class ModFattura
                         INC2 = 0
                         filtro = ",00"
                     Else
-                        If (FILTROIVADISCOUNTED.LastIndexOf(",") = FILTROIVADISCOUNTED.Length - 2) Then
+                        If (TOTIVA1.ToString.LastIndexOf(",") = TOTIVA1.ToString.Length - 2) Then
                             INC2 = 10
                             filtro = "0"
                         ElseIf FILTROIVADISCOUNTED.LastIndexOf(",") = FILTROIVADISCOUNTED.Length - 1 Then
@@ -402,7 +402,7 @@ Partial Public Class ModFattura
                         INC2 = 0
                         filtro = ",00"
                     Else
-                        If FILTROIVA.LastIndexOf(",") = FILTROIVA.Length - 2 Then
+                        If iva1.ToString.LastIndexOf(",") = iva1.ToString.Length - 2 Then
                             INC2 = 10
                             filtro = "0"
                         ElseIf FILTROIVA.LastIndexOf(",") = FILTROIVA.Length - 1 Then
@@ -420,7 +420,7 @@ Partial Public Class ModFattura
                         INC2 = 0
                         filtro = ",00"
                     Else
-                        If (FILTROIVADISCOUNTED.LastIndexOf(",") = FILTROIVADISCOUNTED.Length - 2) Then
+                        If (TOTIVA2.ToString.LastIndexOf(",") = TOTIVA2.ToString.Length - 2) Then
                             INC2 = 10
                             filtro = "0"
                         ElseIf FILTROIVADISCOUNTED.LastIndexOf(",") = FILTROIVADISCOUNTED.Length - 1 Then
@@ -443,7 +443,7 @@ Partial Public Class ModFattura
                         INC2 = 0
                         filtro = ",00"
                     Else
-                        If (FILTROIVA.LastIndexOf(",") = FILTROIVA.Length - 2) Then
+                        If (iva2.ToString.LastIndexOf(",") = iva2.ToString.Length - 2) Then
                             INC2 = 10
                             filtro = "0"
                         ElseIf FILTROIVA.LastIndexOf(",") = FILTROIVA.Length - 1 Then
@@ -461,7 +461,7 @@ Partial Public Class ModFattura
                         INC2 = 0
                         filtro = ",00"
                     Else
-                        If FILTROIVADISCOUNTED.LastIndexOf(",") = FILTROIVADISCOUNTED.Length - 2 Then
+                        If TOTIVA3.ToString.LastIndexOf(",") = TOTIVA3.ToString.Length - 2 Then
                             INC2 = 10
                             filtro = "0"
                         ElseIf FILTROIVADISCOUNTED.LastIndexOf(",") = FILTROIVADISCOUNTED.Length - 1 Then
@@ -484,7 +484,7 @@ Partial Public Class ModFattura
                         INC2 = 0
                         filtro = ",00"
                     Else
-                        If FILTROIVA.LastIndexOf(",") = FILTROIVA.Length - 2 Then
+                        If iva3.ToString.LastIndexOf(",") = iva3.ToString.Length - 2 Then
                             INC2 = 10
                             filtro = "0"
                         ElseIf FILTROIVA.LastIndexOf(",") = FILTROIVA.Length - 1 Then
@@ -503,7 +503,7 @@ Partial Public Class ModFattura
                         INC2 = 0
                         filtro = ",00"
                     Else
-                        If FILTROIVADISCOUNTED.LastIndexOf(",") = FILTROIVADISCOUNTED.Length - 2 Then
+                        If TOTIVA4.ToString.LastIndexOf(",") = TOTIVA4.ToString.Length - 2 Then
                             INC2 = 10
                             filtro = "0"
                         ElseIf FILTROIVADISCOUNTED.LastIndexOf(",") = FILTROIVADISCOUNTED.Length - 1 Then
@@ -526,7 +526,7 @@ Partial Public Class ModFattura
                         INC2 = 0
                         filtro = ",00"
                     Else
-                        If FILTROIVA.LastIndexOf(",") = FILTROIVA.Length - 2 Then
+                        If iva4.ToString.LastIndexOf(",") = iva4.ToString.Length - 2 Then
                             INC2 = 10
                             filtro = "0"
                         ElseIf FILTROIVA.LastIndexOf(",") = FILTROIVA.Length - 1 Then
@@ -552,7 +552,7 @@ Partial Public Class ModFattura
                 INC2 = 0
                 filtro = ",00"
             Else
-                If FILTROIVADISCOUNTED.LastIndexOf(",") = FILTROIVADISCOUNTED.Length - 2 Then
+                If TOTNETX.ToString.LastIndexOf(",") = TOTNETX.ToString.Length - 2 Then
                     INC2 = 10
                     filtro = "0"
                 ElseIf FILTROIVADISCOUNTED.LastIndexOf(",") = FILTROIVADISCOUNTED.Length - 1 Then
@@ -571,7 +571,7 @@ Partial Public Class ModFattura
                 INC2 = 0
                 filtro = ",00"
             Else
-                If FILTROIVADISCOUNTED.LastIndexOf(",") = FILTROIVADISCOUNTED.Length - 2 Then
+                If TOTFATT.ToString.LastIndexOf(",") = TOTFATT.ToString.Length - 2 Then
                     INC2 = 10
                     filtro = "0"
                 ElseIf FILTROIVADISCOUNTED.LastIndexOf(",") = FILTROIVADISCOUNTED.Length - 1 Then
@@ -592,7 +592,7 @@ Partial Public Class ModFattura
                 INC2 = 0
                 filtro = ",00"
             Else
-                If FILTROIVADISCOUNTED.LastIndexOf(",") = FILTROIVADISCOUNTED.Length - 2 Then
+                If TOTFATTSTR.ToString.LastIndexOf(",") = TOTFATTSTR.ToString.Length - 2 Then
                     INC2 = 10
                     filtro = "0"
                 ElseIf FILTROIVADISCOUNTED.LastIndexOf(",") = FILTROIVADISCOUNTED.Length - 1 Then
@@ -612,7 +612,7 @@ Partial Public Class ModFattura
                 INC2 = 0
                 filtro = ",00"
             Else
-                If FILTROIVA.LastIndexOf(",") = FILTROIVA.Length - 2 Then
+                If TOTIVAFATT.ToString.LastIndexOf(",") = TOTIVAFATT.ToString.Length - 2 Then
                     INC2 = 10
                     filtro = "0"
                 ElseIf FILTROIVA.LastIndexOf(",") = FILTROIVA.Length - 1 Then
