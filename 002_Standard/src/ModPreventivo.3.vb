@@ -243,7 +243,7 @@ Partial Public Class ModPreventivo
                     If UBound(Split(TotImp1, ",")) = 1 Then
                         ' A comma that is second from last means one decimal, so a "0" is
                         ' appended. For example, 12,5 prints as "12,50".
-                        If TotImp1Str.LastIndexOf(",") = TotImp1Str.Length - 2 Then
+                        If TotImp1.ToString.LastIndexOf(",") = TotImp1.ToString.Length - 2 Then
                             lunghezza = 10
                             MyString = "0"
                         ElseIf TotImp1Str.LastIndexOf(",") = TotImp1Str.Length - 1 Then
@@ -270,7 +270,7 @@ Partial Public Class ModPreventivo
                     TotImp2Str = TotImp2.ToString.Substring(0, TotImp2.ToString.IndexOf(",") + 2)
 
                     If UBound(Split(TotImp2, ",")) = 1 Then
-                        If TotImp2Str.LastIndexOf(",") = TotImp2Str.Length - 2 Then
+                        If TotImp2.ToString.LastIndexOf(",") = TotImp2.ToString.Length - 2 Then
                             lunghezza = 10
                             MyString = "0"
                         ElseIf TotImp2Str.LastIndexOf(",") = TotImp2Str.Length - 1 Then
@@ -292,7 +292,7 @@ Partial Public Class ModPreventivo
                     ImponibileIva2 = Math.Round(ImponibileIva2, 2, MidpointRounding.AwayFromZero)
                     ImponibileIva2Str = ImponibileIva2.ToString.Substring(0, ImponibileIva2.ToString.IndexOf(",") + 2)
                     If UBound(Split(ImponibileIva2, ",")) = 1 Then
-                        If ImponibileIva2Str.LastIndexOf(",") = ImponibileIva2Str.Length - 2 Then
+                        If ImponibileIva2.ToString.LastIndexOf(",") = ImponibileIva2.ToString.Length - 2 Then
                             lunghezza = 10
                             MyString = "0"
                         ElseIf ImponibileIva2Str.LastIndexOf(",") = ImponibileIva2Str.Length - 1 Then
@@ -310,7 +310,7 @@ Partial Public Class ModPreventivo
                     TotImp3Str = TotImp3.ToString.Substring(0, TotImp3.ToString.IndexOf(",") + 2)
 
                     If UBound(Split(TotImp3, ",")) = 1 Then
-                        If TotImp3Str.LastIndexOf(",") = TotImp3Str.Length - 2 Then
+                        If TotImp3.ToString.LastIndexOf(",") = TotImp3.ToString.Length - 2 Then
                             lunghezza = 10
                             MyString = "0"
                         ElseIf TotImp3Str.LastIndexOf(",") = TotImp3Str.Length - 1 Then
@@ -329,7 +329,7 @@ Partial Public Class ModPreventivo
                     ImponibileIva3 = Math.Round(ImponibileIva3, 2, MidpointRounding.AwayFromZero)
                     ImponibileIva3Str = ImponibileIva3.ToString.Substring(0, ImponibileIva3.ToString.IndexOf(",") + 2)
                     If UBound(Split(ImponibileIva3, ",")) = 1 Then
-                        If ImponibileIva3Str.LastIndexOf(",") = ImponibileIva3Str.Length - 2 Then
+                        If ImponibileIva3.ToString.LastIndexOf(",") = ImponibileIva3.ToString.Length - 2 Then
                             lunghezza = 10
                             MyString = "0"
                         ElseIf ImponibileIva3Str.LastIndexOf(",") = ImponibileIva3Str.Length - 1 Then
@@ -347,7 +347,7 @@ Partial Public Class ModPreventivo
                     TotImp4Str = TotImp4.ToString.Substring(0, TotImp4.ToString.IndexOf(",") + 2)
 
                     If UBound(Split(TotImp4Str, ",")) = 1 Then
-                        If TotImp4Str.LastIndexOf(",") = TotImp4Str.Length - 2 Then
+                        If TotImp4.ToString.LastIndexOf(",") = TotImp4.ToString.Length - 2 Then
                             lunghezza = 10
                             MyString = "0"
                         ElseIf TotImp4Str.LastIndexOf(",") = TotImp4Str.Length - 1 Then
@@ -366,7 +366,7 @@ Partial Public Class ModPreventivo
                     ImponibileIva4 = Math.Round(ImponibileIva4, 2, MidpointRounding.AwayFromZero)
                     ImponibileIva4Str = ImponibileIva4.ToString.Substring(0, ImponibileIva4.ToString.IndexOf(",") + 2)
                     If UBound(Split(ImponibileIva4, ",")) = 1 Then
-                        If ImponibileIva4Str.LastIndexOf(",") = ImponibileIva4Str.Length - 2 Then
+                        If ImponibileIva4.ToString.LastIndexOf(",") = ImponibileIva4.ToString.Length - 2 Then
                             lunghezza = 10
                             MyString = "0"
                         ElseIf ImponibileIva4Str.LastIndexOf(",") = ImponibileIva4Str.Length - 1 Then
@@ -394,7 +394,7 @@ Partial Public Class ModPreventivo
             TotSpeseTraspStr = TotSpeseTrasp.ToString.Substring(0, TotSpeseTrasp.ToString.IndexOf(",") + 2)
 
             If UBound(Split(TotSpeseTrasp, ",")) = 1 Then
-                If TotSpeseTraspStr.LastIndexOf(",") = TotSpeseTraspStr.Length - 2 Then
+                If TotSpeseTrasp.ToString.LastIndexOf(",") = TotSpeseTrasp.ToString.Length - 2 Then
                     lunghezza = 10
                     MyString = "0"
                 ElseIf TotSpeseTraspStr.LastIndexOf(",") = TotSpeseTraspStr.Length - 1 Then
@@ -412,7 +412,7 @@ Partial Public Class ModPreventivo
             TotMerce = TotImp1 + TotImp2 + TotImp3 + TotImp4
             TotMerceStr = TotMerce.ToString.Substring(0, TotMerce.ToString.IndexOf(",") + 2)
             If UBound(Split(TotMerce, ",")) = 1 Then
-                If TotMerceStr.LastIndexOf(",") = TotMerceStr.Length - 2 Then
+                If TotMerce.ToString.LastIndexOf(",") = TotMerce.ToString.Length - 2 Then
                     lunghezza = 10
                     MyString = "0"
                 ElseIf TotMerceStr.LastIndexOf(",") = TotMerceStr.Length - 1 Then
@@ -432,7 +432,7 @@ Partial Public Class ModPreventivo
             TotMargine = TotMerce - TotSpeseTrasp + (TextBox15.Text * 1) + (TextBox16.Text * 1) + (TextBox17.Text * 1)
             TotMargineStr = TotMargine.ToString.Substring(0, TotMargine.ToString.IndexOf(",") + 2)
             If UBound(Split(TotMargine, ",")) = 1 Then
-                If TotMargineStr.LastIndexOf(",") = TotMargineStr.Length - 2 Then
+                If TotMargine.ToString.LastIndexOf(",") = TotMargine.ToString.Length - 2 Then
                     lunghezza = 10
                     MyString = "0"
                 ElseIf TotMargineStr.LastIndexOf(",") = TotMargineStr.Length - 1 Then
@@ -450,7 +450,7 @@ Partial Public Class ModPreventivo
             TotIva = ImponibileIva1 + ImponibileIva2 + ImponibileIva3 + ImponibileIva4
             TotIvaStr = TotIva.ToString.Substring(0, TotIva.ToString.IndexOf(",") + 2)
             If UBound(Split(TotIva, ",")) = 1 Then
-                If TotIvaStr.LastIndexOf(",") = TotIvaStr.Length - 2 Then
+                If TotIva.ToString.LastIndexOf(",") = TotIva.ToString.Length - 2 Then
                     lunghezza = 10
                     MyString = "0"
                 ElseIf TotIvaStr.LastIndexOf(",") = TotIvaStr.Length - 1 Then
