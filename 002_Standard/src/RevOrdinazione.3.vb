@@ -234,7 +234,7 @@ Partial Public Class RevOrdinazione
                     ' character is kept.
                     StringgioneIVA1 = PBIVA1.ToString.Substring(0, PBIVA1.ToString.IndexOf(",") + 2)
                     If UBound(Split(PBIVA1, ",")) = 1 Then
-                        If StringgioneIVA1.LastIndexOf(",") = StringgioneIVA1.Length - 2 Then
+                        If PBIVA1.ToString.LastIndexOf(",") = PBIVA1.ToString.Length - 2 Then
                             ' A value with one decimal digit gets a "0" appended (12,5 becomes
                             ' 12,50), and a value with no comma gets ",00". x1 shifts the text
                             ' right to make up for the shorter width estimate.
@@ -264,7 +264,7 @@ Partial Public Class RevOrdinazione
 
                     StringgioneIVA2 = PBIVA2.ToString.Substring(0, PBIVA2.ToString.IndexOf(",") + 2)
                     If UBound(Split(PBIVA2, ",")) = 1 Then
-                        If StringgioneIVA2.LastIndexOf(",") = StringgioneIVA2.Length - 2 Then
+                        If PBIVA2.ToString.LastIndexOf(",") = PBIVA2.ToString.Length - 2 Then
                             x1 = 10
                             PartIVAC = "0"
                         ElseIf StringgioneIVA2.LastIndexOf(",") = StringgioneIVA2.Length - 1 Then
@@ -289,7 +289,7 @@ Partial Public Class RevOrdinazione
                     TotIvaB = Math.Round(TotIvaB, 2, MidpointRounding.AwayFromZero)
                     StringgioneIVA1 = TotIvaB.ToString.Substring(0, TotIvaB.ToString.IndexOf(",") + 2)
                     If UBound(Split(TotIvaB, ",")) = 1 Then
-                        If StringgioneIVA1.LastIndexOf(",") = StringgioneIVA1.Length - 2 Then
+                        If TotIvaB.ToString.LastIndexOf(",") = TotIvaB.ToString.Length - 2 Then
                             x1 = 10
                             PartIVAC = "0"
                         ElseIf StringgioneIVA1.LastIndexOf(",") = StringgioneIVA1.Length - 1 Then
@@ -308,7 +308,7 @@ Partial Public Class RevOrdinazione
 
                     StringgioneIVA3 = PBIVA3.ToString.Substring(0, PBIVA3.ToString.IndexOf(",") + 2)
                     If UBound(Split(PBIVA3, ",")) = 1 Then
-                        If StringgioneIVA3.LastIndexOf(",") = StringgioneIVA3.Length - 2 Then
+                        If PBIVA3.ToString.LastIndexOf(",") = PBIVA3.ToString.Length - 2 Then
                             x1 = 10
                             PartIVAC = "0"
                         ElseIf StringgioneIVA3.LastIndexOf(",") = StringgioneIVA3.Length - 1 Then
@@ -330,7 +330,7 @@ Partial Public Class RevOrdinazione
                     TotIvaC = Math.Round(TotIvaC, 2, MidpointRounding.AwayFromZero)
                     StringgioneIVA2 = TotIvaC.ToString.Substring(0, TotIvaC.ToString.IndexOf(",") + 2)
                     If UBound(Split(TotIvaC, ",")) = 1 Then
-                        If StringgioneIVA2.LastIndexOf(",") = StringgioneIVA2.Length - 2 Then
+                        If TotIvaC.ToString.LastIndexOf(",") = TotIvaC.ToString.Length - 2 Then
                             x1 = 10
                             PartIVAC = "0"
                         ElseIf StringgioneIVA2.LastIndexOf(",") = StringgioneIVA2.Length - 1 Then
@@ -349,7 +349,7 @@ Partial Public Class RevOrdinazione
 
                     StringgioneIVA4 = PBIVA4.ToString.Substring(0, PBIVA4.ToString.IndexOf(",") + 2)
                     If UBound(Split(StringgioneIVA4, ",")) = 1 Then
-                        If StringgioneIVA4.LastIndexOf(",") = StringgioneIVA4.Length - 2 Then
+                        If PBIVA4.ToString.LastIndexOf(",") = PBIVA4.ToString.Length - 2 Then
                             x1 = 10
                             PartIVAC = "0"
                         ElseIf StringgioneIVA4.LastIndexOf(",") = StringgioneIVA4.Length - 1 Then
@@ -373,7 +373,7 @@ Partial Public Class RevOrdinazione
                     StringgioneTotIvaTotIVA4 = TotIvaD.ToString.Substring(0, TotIvaD.ToString.IndexOf(",") + 2)
 
                     If UBound(Split(TotIvaD, ",")) = 1 Then
-                        If StringgioneTotIvaTotIVA4.LastIndexOf(",") = StringgioneTotIvaTotIVA4.Length - 2 Then
+                        If TotIvaD.ToString.LastIndexOf(",") = TotIvaD.ToString.Length - 2 Then
                             x1 = 10
                             PartIVAC = "0"
                         ElseIf StringgioneTotIvaTotIVA4.LastIndexOf(",") = StringgioneTotIvaTotIVA4.Length - 1 Then
@@ -400,7 +400,7 @@ Partial Public Class RevOrdinazione
 
 
             If UBound(Split(TOTTOT, ",")) = 1 Then
-                If StringgioneTotf.LastIndexOf(",") = StringgioneTotf.Length - 2 Then
+                If TOTTOT.ToString.LastIndexOf(",") = TOTTOT.ToString.Length - 2 Then
                     x1 = 10
                     PartIVAC = "0"
                 ElseIf StringgioneTotf.LastIndexOf(",") = StringgioneTotf.Length - 1 Then
@@ -420,7 +420,7 @@ Partial Public Class RevOrdinazione
             TotImponibile = PBIVA1 + PBIVA2 + PBIVA3 + PBIVA4
             StringgioneImp = TotImponibile.ToString.Substring(0, TotImponibile.ToString.IndexOf(",") + 2)
             If UBound(Split(TotImponibile, ",")) = 1 Then
-                If StringgioneImp.LastIndexOf(",") = StringgioneImp.Length - 2 Then
+                If TotImponibile.ToString.LastIndexOf(",") = TotImponibile.ToString.Length - 2 Then
                     x1 = 10
                     PartIVAC = "0"
                 ElseIf StringgioneImp.LastIndexOf(",") = StringgioneImp.Length - 1 Then
@@ -443,7 +443,7 @@ Partial Public Class RevOrdinazione
             StringgioneTotDoc = TotaleDoc.ToString.Substring(0, TotaleDoc.ToString.IndexOf(",") + 2)
 
             If UBound(Split(TotaleDoc, ",")) = 1 Then
-                If StringgioneTotDoc.LastIndexOf(",") = StringgioneTotDoc.Length - 2 Then
+                If TotaleDoc.ToString.LastIndexOf(",") = TotaleDoc.ToString.Length - 2 Then
                     x1 = 10
                     PartIVAC = "0"
                 ElseIf StringgioneTotDoc.LastIndexOf(",") = StringgioneTotDoc.Length - 1 Then
@@ -467,7 +467,7 @@ Partial Public Class RevOrdinazione
             Dim StringgioneTotT As String
             StringgioneTotT = StringgioneTot.ToString.Substring(0, StringgioneTot.ToString.IndexOf(",") + 2)
             If UBound(Split(StringgioneTot, ",")) = 1 Then
-                If StringgioneTotT.LastIndexOf(",") = StringgioneTotT.Length - 2 Then
+                If StringgioneTot.ToString.LastIndexOf(",") = StringgioneTot.ToString.Length - 2 Then
                     x1 = 10
                     PartIVAC = "0"
                 ElseIf StringgioneTotT.LastIndexOf(",") = StringgioneTotT.Length - 1 Then
