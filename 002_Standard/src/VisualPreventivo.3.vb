@@ -219,7 +219,7 @@ Partial Public Class VisualPreventivo
                     ' has no comma, so only its first character is kept and it prints "120,00".
                     appB3 = num.ToString.Substring(0, num.ToString.IndexOf(",") + 2)
                     If UBound(Split(num, ",")) = 1 Then
-                        If appB3.LastIndexOf(",") = appB3.Length - 2 Then
+                        If num.ToString.LastIndexOf(",") = num.ToString.Length - 2 Then
                             r = 10
                             scrivo = "0"
                         Else
@@ -244,7 +244,7 @@ Partial Public Class VisualPreventivo
 
                     appB3 = numA.ToString.Substring(0, numA.ToString.IndexOf(",") + 2)
                     If UBound(Split(numA, ",")) = 1 Then
-                        If appB3.LastIndexOf(",") = appB3.Length - 2 Then
+                        If numA.ToString.LastIndexOf(",") = numA.ToString.Length - 2 Then
                             r = 10
                             scrivo = "0"
                         Else
@@ -271,7 +271,7 @@ Partial Public Class VisualPreventivo
                     NN2a = Math.Round(NN2a, 2, MidpointRounding.AwayFromZero)
                     convalori1 = NN2a.ToString.Substring(0, NN2a.ToString.IndexOf(",") + 2)
                     If UBound(Split(NN2a, ",")) = 1 Then
-                        If convalori1.LastIndexOf(",") = convalori1.Length - 2 Then
+                        If NN2a.ToString.LastIndexOf(",") = NN2a.ToString.Length - 2 Then
                             r = 10
                             scrivo = "0"
                         Else
@@ -289,7 +289,7 @@ Partial Public Class VisualPreventivo
                     e.Graphics.DrawString(NN2a & scrivo, myfont10, Brushes.Black, 300 - (Int((convalori1.ToString.Length)) * 5) + r, 895)
                     appB3 = numt.ToString.Substring(0, numt.ToString.IndexOf(",") + 2)
                     If UBound(Split(numt, ",")) = 1 Then
-                        If appB3.LastIndexOf(",") = appB3.Length - 2 Then
+                        If numt.ToString.LastIndexOf(",") = numt.ToString.Length - 2 Then
                             r = 10
                             scrivo = "0"
                         Else
@@ -312,7 +312,7 @@ Partial Public Class VisualPreventivo
                     NN4a = Math.Round(NN4a, 2, MidpointRounding.AwayFromZero)
                     convalori1 = NN4a.ToString.Substring(0, NN4a.ToString.IndexOf(",") + 2)
                     If UBound(Split(NN4a, ",")) = 1 Then
-                        If convalori1.LastIndexOf(",") = convalori1.Length - 2 Then
+                        If NN4a.ToString.LastIndexOf(",") = NN4a.ToString.Length - 2 Then
                             r = 10
                             scrivo = "0"
                         Else
@@ -331,7 +331,7 @@ Partial Public Class VisualPreventivo
                     Dim appB32 As String
                     appB32 = numS.ToString.Substring(0, numS.ToString.IndexOf(",") + 2)
                     If UBound(Split(appB32, ",")) = 1 Then
-                        If appB32.LastIndexOf(",") = appB32.Length - 2 Then
+                        If numS.ToString.LastIndexOf(",") = numS.ToString.Length - 2 Then
                             r = 10
                             scrivo = "0"
                         Else
@@ -354,7 +354,7 @@ Partial Public Class VisualPreventivo
                     NN1a = Math.Round(NN1a, 2, MidpointRounding.AwayFromZero)
                     appB3 = NN1a.ToString.Substring(0, NN1a.ToString.IndexOf(",") + 2)
                     If UBound(Split(NN1a, ",")) = 1 Then
-                        If appB3.LastIndexOf(",") = appB3.Length - 2 Then
+                        If NN1a.ToString.LastIndexOf(",") = NN1a.ToString.Length - 2 Then
                             r = 10
                             scrivo = "0"
                         Else
@@ -378,7 +378,7 @@ Partial Public Class VisualPreventivo
             ColmNetto = ColmVada1 + ColmVada2 + ColmVada3 + ColmVada4
             Dim appC As String = ColmNetto.ToString.Substring(0, ColmNetto.ToString.IndexOf(",") + 2)
             If UBound(Split(ColmNetto, ",")) = 1 Then
-                If appC.LastIndexOf(",") = appC.Length - 2 Then
+                If ColmNetto.ToString.LastIndexOf(",") = ColmNetto.ToString.Length - 2 Then
                     r = 10
                     scrivo = "0"
                 Else
@@ -423,7 +423,7 @@ Partial Public Class VisualPreventivo
             TOTAPPOx = num + numA + numt + numS - ColmNetto + (TextBox15.Text * 1) + (TextBox16.Text * 1) + (TextBox17.Text * 1)
             TOTVadaM2 = TOTAPPOx.ToString.Substring(0, TOTAPPOx.ToString.IndexOf(",") + 2)
             If UBound(Split(TOTAPPOx, ",")) = 1 Then
-                If TOTVadaM2.LastIndexOf(",") = TOTVadaM2.Length - 2 Then
+                If TOTAPPOx.ToString.LastIndexOf(",") = TOTAPPOx.ToString.Length - 2 Then
                     r = 10
                     scrivo = "0"
                 Else
@@ -444,7 +444,7 @@ Partial Public Class VisualPreventivo
             TotMerc = NN2a + NN4a + NN1a + NN3a
             TOT1 = TotMerc.ToString.Substring(0, TotMerc.ToString.IndexOf(",") + 2)
             If UBound(Split(TotMerc, ",")) = 1 Then
-                If TOT1.LastIndexOf(",") = TOT1.Length - 2 Then
+                If TotMerc.ToString.LastIndexOf(",") = TotMerc.ToString.Length - 2 Then
                     r = 10
                     scrivo = "0"
                 Else
