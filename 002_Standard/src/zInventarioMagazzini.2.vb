@@ -162,7 +162,7 @@ Partial Public Class zInventarioMagazzini
                     ' "0", so "12,5" becomes "12,50".
                     H4D = H4.ToString.Substring(0, H4.ToString.IndexOf(",") + 2)
                     If UBound(Split(H4, ",")) = 1 Then
-                        If H4D.LastIndexOf(",") = H4D.Length - 2 Then Y = 10 : A7 = ("0") Else If H4D.LastIndexOf(",") = H4D.Length - 1 Then Y = 20 : A7 = ("00") Else A7 = ""
+                        If H4.ToString.LastIndexOf(",") = H4.ToString.Length - 2 Then Y = 10 : A7 = ("0") Else If H4D.LastIndexOf(",") = H4D.Length - 1 Then Y = 20 : A7 = ("00") Else A7 = ""
                     Else
                         Y = 0
                         A7 = (",00")
@@ -225,7 +225,7 @@ Partial Public Class zInventarioMagazzini
                     H9 = "  PrezzoV: € " & DataGridView1.Rows(I).Cells(10).Value
                     H9D = H9.ToString.Substring(0, H9.ToString.IndexOf(",") + 2)
                     If UBound(Split(CType(H9, String), ",")) = 1 Then
-                        If H9D.LastIndexOf(",") = H9D.Length - 2 Then Y = 10 : A7 = ("0") Else If H9D.LastIndexOf(",") = H9D.Length - 1 Then Y = 20 : A7 = ("00") Else A7 = ""
+                        If H9.ToString.LastIndexOf(",") = H9.ToString.Length - 2 Then Y = 10 : A7 = ("0") Else If H9D.LastIndexOf(",") = H9D.Length - 1 Then Y = 20 : A7 = ("00") Else A7 = ""
                     Else
                         Y = 0
                         A7 = (",00")
@@ -281,7 +281,7 @@ Partial Public Class zInventarioMagazzini
                     valoreTotaleArray = "  Valore Tot: € " + valoreTotale.ToString
                     valoreTotaleD = valoreTotaleArray.ToString.Substring(0, valoreTotaleArray.ToString.IndexOf(",") + 2)
                     If UBound(Split(valoreTotaleArray, ",")) = 1 Then
-                        If valoreTotaleD.LastIndexOf(",") = valoreTotaleD.Length - 2 Then Y = 10 : A7 = ("0") Else If valoreTotaleD.LastIndexOf(",") = valoreTotaleD.Length - 1 Then Y = 20 : A7 = ("00") Else A7 = ""
+                        If valoreTotaleArray.ToString.LastIndexOf(",") = valoreTotaleArray.ToString.Length - 2 Then Y = 10 : A7 = ("0") Else If valoreTotaleD.LastIndexOf(",") = valoreTotaleD.Length - 1 Then Y = 20 : A7 = ("00") Else A7 = ""
                     Else
                         Y = 0
                         A7 = (",00")
@@ -336,7 +336,7 @@ Partial Public Class zInventarioMagazzini
             totValoreArray = totValore.ToString
             totValoreD = totValoreArray.ToString.Substring(0, totValoreArray.ToString.IndexOf(",") + 2)
             If UBound(Split(totValoreArray, ",")) = 1 Then
-                If totValoreD.LastIndexOf(",") = totValoreD.Length - 2 Then
+                If totValoreArray.ToString.LastIndexOf(",") = totValoreArray.ToString.Length - 2 Then
                     Y = 10
                     A7 = ("0")
                 Else
