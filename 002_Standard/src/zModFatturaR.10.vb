@@ -236,7 +236,7 @@ Partial Public Class zModFatturaR
                     Str = Imponibile.ToString.Substring(0, Imponibile.ToString.IndexOf(",") + 2)
                     Dim TT() As String = Split(Imponibile, ",")
                     If UBound(TT) = 1 Then
-                        If Str.LastIndexOf(",") = Str.Length - 2 Then
+                        If Imponibile.ToString.LastIndexOf(",") = Imponibile.ToString.Length - 2 Then
                             X = 10 : Y = "0"
                         ElseIf Str.LastIndexOf(",") = Str.Length - 1 Then
                             X = 20 : Y = "00"
@@ -257,7 +257,7 @@ Partial Public Class zModFatturaR
                     Str = Imponibile20.ToString.Substring(0, Imponibile20.ToString.IndexOf(",") + 2)
                     Dim TT20() As String = Split(Imponibile20, ",")
                     If UBound(TT20) = 1 Then
-                        If Str.LastIndexOf(",") = Str.Length - 2 Then
+                        If Imponibile20.ToString.LastIndexOf(",") = Imponibile20.ToString.Length - 2 Then
                             X = 10 : Y = "0"
                         ElseIf Str.LastIndexOf(",") = Str.Length - 1 Then
                             X = 20 : Y = "00"
@@ -280,7 +280,7 @@ Partial Public Class zModFatturaR
                     Strx = Imposta20.ToString.Substring(0, Imposta20.ToString.IndexOf(",") + 2)
                     Dim TI() As String = Split(Imposta20, ",")
                     If UBound(TI) = 1 Then
-                        If Strx.LastIndexOf(",") = Strx.Length - 2 Then
+                        If Imposta20.ToString.LastIndexOf(",") = Imposta20.ToString.Length - 2 Then
                             X = 10 : Y = "0"
                         ElseIf Strx.LastIndexOf(",") = Strx.Length - 1 Then
                             X = 20 : Y = "00"
@@ -296,7 +296,7 @@ Partial Public Class zModFatturaR
                     Str = Imponibile10.ToString.Substring(0, Imponibile10.ToString.IndexOf(",") + 2)
                     Dim TT10() As String = Split(Imponibile10, ",")
                     If UBound(TT10) = 1 Then
-                        If Str.LastIndexOf(",") = Str.Length - 2 Then
+                        If Imponibile10.ToString.LastIndexOf(",") = Imponibile10.ToString.Length - 2 Then
                             X = 10 : Y = "0"
                         ElseIf Str.LastIndexOf(",") = Str.Length - 1 Then
                             X = 20 : Y = "00"
@@ -316,7 +316,7 @@ Partial Public Class zModFatturaR
                     Strx = Imposta10.ToString.Substring(0, Imposta10.ToString.IndexOf(",") + 2)
                     Dim TI10() As String = Split(Imposta10, ",")
                     If UBound(TI10) = 1 Then
-                        If Strx.LastIndexOf(",") = Strx.Length - 2 Then
+                        If Imposta10.ToString.LastIndexOf(",") = Imposta10.ToString.Length - 2 Then
                             X = 10 : Y = "0"
                         ElseIf Strx.LastIndexOf(",") = Strx.Length - 1 Then
                             X = 20 : Y = "00"
@@ -332,7 +332,7 @@ Partial Public Class zModFatturaR
                     Str = Imponibile4.ToString.Substring(0, Imponibile4.ToString.IndexOf(",") + 2)
                     Dim TT4() As String = Split(Imponibile4, ",")
                     If UBound(TT4) = 1 Then
-                        If Str.LastIndexOf(",") = Str.Length - 2 Then
+                        If Imponibile4.ToString.LastIndexOf(",") = Imponibile4.ToString.Length - 2 Then
                             X = 10 : Y = "0"
                         ElseIf Str.LastIndexOf(",") = Str.Length - 1 Then
                             X = 20 : Y = "00"
@@ -354,7 +354,7 @@ Partial Public Class zModFatturaR
 
                     Dim TI4() As String = Split(Imposta4, ",")
                     If UBound(TI4) = 1 Then
-                        If Strx.LastIndexOf(",") = Strx.Length - 2 Then
+                        If Imposta4.ToString.LastIndexOf(",") = Imposta4.ToString.Length - 2 Then
                             X = 10 : Y = "0"
                         ElseIf Strx.LastIndexOf(",") = Strx.Length - 1 Then
                             X = 20 : Y = "00"
@@ -373,7 +373,7 @@ Partial Public Class zModFatturaR
             K4 = Totale.ToString.Substring(0, Totale.ToString.IndexOf(",") + 2)
             Dim TITot() As String = Split(Totale, ",")
             If UBound(TITot) = 1 Then
-                If K4.LastIndexOf(",") = K4.Length - 2 Then
+                If Totale.ToString.LastIndexOf(",") = Totale.ToString.Length - 2 Then
                     X = 10 : Y = "0"
                 ElseIf K4.LastIndexOf(",") = K4.Length - 1 Then
                     X = 20 : Y = "00"
@@ -389,7 +389,7 @@ Partial Public Class zModFatturaR
             K = TOTTOT.ToString.Substring(0, TOTTOT.ToString.IndexOf(",") + 2)
             Dim TITOTT() As String = Split(TOTTOT, ",")
             If UBound(TITOTT) = 1 Then
-                If K.LastIndexOf(",") = K.Length - 2 Then
+                If TOTTOT.ToString.LastIndexOf(",") = TOTTOT.ToString.Length - 2 Then
                     X = 10 : Y = "0"
                 ElseIf K.LastIndexOf(",") = K.Length - 1 Then
                     X = 20 : Y = "00"
@@ -408,7 +408,7 @@ Partial Public Class zModFatturaR
             Dim NINIOS() As String = Split(ImponibileStampa, ",")
 
             If UBound(NINIOS) = 1 Then
-                If K1.LastIndexOf(",") = K1.Length - 2 Then
+                If ImponibileStampa.ToString.LastIndexOf(",") = ImponibileStampa.ToString.Length - 2 Then
                     X = 10 : Y = "0"
                 ElseIf K1.LastIndexOf(",") = K1.Length - 1 Then
                     X = 20 : Y = "00"
@@ -426,7 +426,7 @@ Partial Public Class zModFatturaR
 
 
             If UBound(ITOT) = 1 Then
-                If K2.LastIndexOf(",") = K2.Length - 2 Then
+                If StringaTOT.ToString.LastIndexOf(",") = StringaTOT.ToString.Length - 2 Then
                     X = 10 : Y = "0"
                 ElseIf K2.LastIndexOf(",") = K2.Length - 1 Then
                     X = 20 : Y = "00"
