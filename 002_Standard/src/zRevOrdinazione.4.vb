@@ -284,7 +284,7 @@ Partial Public Class zRevOrdinazione
                     If UBound(Split(ImponibileIVA1, ",")) = 1 Then
 
 
-                        If Imponibile1.LastIndexOf(",") = Imponibile1.Length - 2 Then
+                        If ImponibileIVA1.ToString.LastIndexOf(",") = ImponibileIVA1.ToString.Length - 2 Then
                             Qa = 10
                             myprezzo = "0"
 
@@ -312,7 +312,7 @@ Partial Public Class zRevOrdinazione
 
                     If UBound(Split(ImponibileIVA2, ",")) = 1 Then
 
-                        If stringaSuDueDecimale.LastIndexOf(",") = stringaSuDueDecimale.Length - 2 Then
+                        If ImponibileIVA2.ToString.LastIndexOf(",") = ImponibileIVA2.ToString.Length - 2 Then
                             Qa = 10
                             myprezzo = "0"
                         ElseIf stringaSuDueDecimale.LastIndexOf(",") = stringaSuDueDecimale.Length - 1 Then
@@ -337,7 +337,7 @@ Partial Public Class zRevOrdinazione
                     StringaSuTreDecimali = iva2.ToString.Substring(0, iva2.ToString.IndexOf(",") + 2)
                     If UBound(Split(iva2, ",")) = 1 Then
 
-                        If StringaSuTreDecimali.LastIndexOf(",") = StringaSuTreDecimali.Length - 2 Then
+                        If iva2.ToString.LastIndexOf(",") = iva2.ToString.Length - 2 Then
                             Qa = 10
                             myprezzo = "0"
                         ElseIf StringaSuTreDecimali.LastIndexOf(",") = StringaSuTreDecimali.Length - 1 Then
@@ -358,7 +358,7 @@ Partial Public Class zRevOrdinazione
                     If UBound(Split(ImponibileIVA3, ",")) = 1 Then
 
 
-                        If stringaSuDueDecimale.LastIndexOf(",") = stringaSuDueDecimale.Length - 2 Then
+                        If ImponibileIVA3.ToString.LastIndexOf(",") = ImponibileIVA3.ToString.Length - 2 Then
                             Qa = 10
                             myprezzo = "0"
                         ElseIf stringaSuDueDecimale.LastIndexOf(",") = stringaSuDueDecimale.Length - 1 Then
@@ -379,7 +379,7 @@ Partial Public Class zRevOrdinazione
                     StringaSuTreDecimali = iva3.ToString.Substring(0, iva3.ToString.IndexOf(",") + 2)
                     If UBound(Split(iva3, ",")) = 1 Then
 
-                        If StringaSuTreDecimali.LastIndexOf(",") = StringaSuTreDecimali.Length - 2 Then
+                        If iva3.ToString.LastIndexOf(",") = iva3.ToString.Length - 2 Then
                             Qa = 10
                             myprezzo = "0"
                         ElseIf StringaSuTreDecimali.LastIndexOf(",") = StringaSuTreDecimali.Length - 1 Then
@@ -399,7 +399,7 @@ Partial Public Class zRevOrdinazione
 
                     If UBound(Split(stringaSuDueDecimale, ",")) = 1 Then
 
-                        If stringaSuDueDecimale.LastIndexOf(",") = stringaSuDueDecimale.Length - 2 Then
+                        If ImponibileIVA4.ToString.LastIndexOf(",") = ImponibileIVA4.ToString.Length - 2 Then
                             Qa = 10
                             myprezzo = "0"
 
@@ -423,7 +423,7 @@ Partial Public Class zRevOrdinazione
                     StringaSuTreDecimali = iva4.ToString.Substring(0, iva4.ToString.IndexOf(",") + 2)
                     If UBound(Split(iva4, ",")) = 1 Then
 
-                        If StringaSuTreDecimali.LastIndexOf(",") = StringaSuTreDecimali.Length - 2 Then
+                        If iva4.ToString.LastIndexOf(",") = iva4.ToString.Length - 2 Then
                             Qa = 10
                             myprezzo = "0"
                         ElseIf StringaSuTreDecimali.LastIndexOf(",") = StringaSuTreDecimali.Length - 1 Then
@@ -451,7 +451,7 @@ Partial Public Class zRevOrdinazione
 
             If UBound(Split(TotaleImponibile, ",")) = 1 Then
 
-                If StampaTotale.LastIndexOf(",") = StampaTotale.Length - 2 Then
+                If TotaleImponibile.ToString.LastIndexOf(",") = TotaleImponibile.ToString.Length - 2 Then
                     Qa = 10
                     myprezzo = "0"
                 ElseIf StampaTotale.LastIndexOf(",") = StampaTotale.Length - 1 Then
@@ -472,7 +472,7 @@ Partial Public Class zRevOrdinazione
             StringaTotaleDocumento = Pericolo1.ToString.Substring(0, Pericolo1.ToString.IndexOf(",") + 2)
             If UBound(Split(Pericolo1, ",")) = 1 Then
 
-                If StringaTotaleDocumento.LastIndexOf(",") = StringaTotaleDocumento.Length - 2 Then
+                If Pericolo1.ToString.LastIndexOf(",") = Pericolo1.ToString.Length - 2 Then
                     Qa = 10
                     myprezzo = "0"
                 ElseIf StringaTotaleDocumento.LastIndexOf(",") = StringaTotaleDocumento.Length - 1 Then
@@ -495,7 +495,7 @@ Partial Public Class zRevOrdinazione
             If UBound(Split(StampaImponibile, ",")) = 1 Then
 
 
-                If StringaTotaleDocumento.LastIndexOf(",") = StringaTotaleDocumento.Length - 2 Then
+                If StampaImponibile.ToString.LastIndexOf(",") = StampaImponibile.ToString.Length - 2 Then
                     Qa = 10
                     myprezzo = "0"
 
@@ -517,7 +517,7 @@ Partial Public Class zRevOrdinazione
             If UBound(Split(TotaleIVA, ",")) = 1 Then
 
 
-                If StampaTotale.LastIndexOf(",") = StampaTotale.Length - 2 Then
+                If TotaleIVA.ToString.LastIndexOf(",") = TotaleIVA.ToString.Length - 2 Then
                     Qa = 10
                     myprezzo = "0"
                 ElseIf StampaTotale.LastIndexOf(",") = StampaTotale.Length - 1 Then
