@@ -35,8 +35,6 @@ Partial Public Class AnagraficaOculista
 
         Dim i As Integer
         Dim dd As Date
-        Dim mese1 As Integer
-        Dim giorno1 As Integer
         Dim this_month As Date
 
         Dim datac As Date
@@ -101,15 +99,6 @@ Partial Public Class AnagraficaOculista
             For i = 0 To totale - 1
                 reader4.Read()
                 dd = reader4.Item(5)
-                Dim dateStr4 As String = dd.Month.ToString & "/" & dd.Day.ToString & "/" & dd.Year.ToString
-                Dim result As Date
-                If (Date.TryParse(dateStr4, result)) Then
-                    mese1 = dd.Month
-                    giorno1 = dd.Day
-                Else
-                    giorno1 = dd.Month
-                    mese1 = dd.Day
-                End If
 
                 If this_month.Month = dd.Month And this_month.Day = dd.Day Then
 

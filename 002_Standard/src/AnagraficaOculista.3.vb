@@ -299,10 +299,6 @@ PROC_ERR:
         End If
 
         If RadioButtonRicAE.Checked = True AndAlso VoceInElenco(ComboBoxRicAE) AndAlso VoceInElenco(ComboBoxRicAE_Occhio) Then
-            If ComboBoxRicAE.Text = "Pachimetria" Then
-                ' For Pachimetria the pattern is quoted like the other items.
-                Apici = "'"
-            End If
             If ComboBoxRicAE_Occhio.Text = "OO" Then
                 SQLString = "SELECT Count(*) FROM OC_" & ComboBoxRicAE.Text & " WHERE IDCliente=" & IDCli & " AND (Valore_OD LIKE " & Apici & "%" & TestoRic & "%" & Apici & " OR Valore_OS LIKE " & Apici & "%" & TestoRic & "%" & Apici & ")"
                 Dim objCommand As OleDbCommand = New OleDbCommand(SQLString, Me.objConnection)

@@ -205,11 +205,9 @@ L0:
 
         oDataReader = comando.ExecuteReader()
 
-        Dim l2 As Integer = 1
         ' Every row in Comuni is read.
         Do While oDataReader.Read()
             ComboBox4.Items.Add(oDataReader(0))
-            l2 = l2 + 1
         Loop
         oDataReader.Close()
         ComboBox4.SelectedIndex = 0

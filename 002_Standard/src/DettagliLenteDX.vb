@@ -425,7 +425,6 @@ err_handler:
     ''' </summary>
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
         Dim riga As Integer = 0
-        Dim colonna = 2
 
         Select Case ComboBox1.Text
             Case "Lontano"
@@ -448,16 +447,9 @@ err_handler:
             TextBox9.Text = SchedaCliente.DataGridView1.Item(0, riga).Value
             TextBox10.Text = SchedaCliente.DataGridView1.Item(1, riga).Value
             TextBox18.Text = SchedaCliente.DataGridView1.Item(2, riga).Value
-            Select Case riga
-                Case 0
-                    colonna = 0
-                Case 1
-                    colonna = 0
-                Case 2
-                    colonna = 0
-            End Select
-            ' The difference is formatted by ControlloDecimanli, e.g. 2.5 becomes "+2,50".
-            TextBox21.Text = ControlloDecimanli(SchedaCliente.DataGridView1.Item(colonna, 2).Value - SchedaCliente.DataGridView1.Item(0, riga).Value)
+            ' The addition is the near row's sphere less the chosen row's; ControlloDecimanli
+            ' formats the difference, e.g. 2.5 becomes "+2,50".
+            TextBox21.Text = ControlloDecimanli(SchedaCliente.DataGridView1.Item(0, 2).Value - SchedaCliente.DataGridView1.Item(0, riga).Value)
             TextBox22.Text = SchedaCliente.TextBox23.Text
             MsgBox("Dati Importati.", MsgBoxStyle.Information)
         Else
