@@ -352,10 +352,11 @@ Gestione:
         End If
         ''''''''''''''''''''' salvataggio dentro la tabella delle righe del magazzino dei dati
 
+        Dim righe As Integer = DataGridView1.Rows.Count
         Call inserisciriga()
         ' Must run after inserisciriga, because the totals are taken from the last row of
         ' DataGridView1.
-        Call aggiornatotali()
+        If DataGridView1.Rows.Count > righe Then Call aggiornatotali()
     End Sub
 
     ''' <summary>

@@ -15,6 +15,7 @@ Partial Public Class zModDDT
 
         On Error GoTo err_
 
+        Dim sconto2prova As Double = CDbl(TextBox14.Text)
         DataGridView1.Rows.Add(1)
         ' inserisce riga nella griglia 1
 
@@ -65,7 +66,7 @@ Partial Public Class zModDDT
         impo = CDbl(DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(5).Value - DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value)
         'IMPONIBILE 
         'riga fattura solo se riga non ha iva
-        If Int(TextBox14.Text) <> 0 Then
+        If CDbl(TextBox14.Text) <> 0 Then
 
             Dim IMPONIBILE As Double
             Dim Percentuale As Integer
@@ -140,7 +141,11 @@ err_:
         ComboBox5.SelectedItem = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(2).Value.ToString
         TextBox11.Text = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(3).Value.ToString
         TextBox12.Text = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(4).Value.ToString
-        ComboBox3.SelectedItem = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(6).Value.ToString   'sconto 1
+        If DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(6).Value.ToString = "0" Then
+            ComboBox3.SelectedItem = "Esente"
+        Else
+            ComboBox3.SelectedItem = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(6).Value.ToString   'sconto 1
+        End If
         TextBox14.Text = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value.ToString   'sconto 2
 
         Button2.Visible = True
@@ -213,11 +218,19 @@ err_:
 
     ''' <summary>
     ''' Sets the exempt flag and shows the related controls as soon as any row holds 0 in cell 6.
-    ''' The loop ends at that row. With no rows the loop body never runs, so the flag and the
-    ''' controls keep their last state.
+    ''' The loop ends at that row. With no rows the flag is cleared and the related controls are
+    ''' hidden.
     ''' </summary>
     Private Sub controlloartiva()
         Dim ix As Integer
+        If DataGridView1.RowCount = 0 Then
+            ARTIVA = 0
+            ComboBox6.Enabled = True
+            ComboBox6.Visible = False
+            TextBox13.Visible = False
+            Label17.Visible = False
+            Label18.Visible = False
+        End If
         For ix = 0 To DataGridView1.RowCount - 1
             If DataGridView1.Rows(ix).Cells(6).Value = "0" Then
                 ARTIVA = 1
@@ -343,6 +356,8 @@ err_:
 
         Exit Sub
 err_:
+        If lettore IsNot Nothing AndAlso Not lettore.IsClosed Then lettore.Close()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
         MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
         Dim errorLogFile As String = Application.StartupPath & "\Error.log"
         IO.File.AppendAllText(errorLogFile, DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
