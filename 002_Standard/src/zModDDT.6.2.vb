@@ -304,13 +304,13 @@ Partial Public Class zModDDT
             objReader11.Read()
             Dim sVariant As String
             sVariant = objReader11.Item(0).ToString
-            ' An empty or unparsable Data01 value falls back to today's date. That date is built
-            ' as day/month/year text and then converted with CDate.
+            ' An empty or unparsable Data01 value falls back to today's date. That date is taken
+            ' from Date.Today.
             If Date.TryParse(sVariant, realdate) = True Then
                 realdate = CDate(sVariant)
             Else
                 sVariant = Date.Today.Day & "/" & Date.Today.Month & "/" & Date.Today.Year
-                realdate = CDate(sVariant)
+                realdate = Date.Today
             End If
             ' When no Table02 row exists, DateTimePicker1 keeps its previous value.
             DateTimePicker1.Value = realdate
@@ -318,8 +318,8 @@ Partial Public Class zModDDT
         End If
 
 
-        ' The connection is closed only on the normal path. The error path exits without reaching
-        ' this point.
+        ' The connection is closed here on the normal path. The error path closes it in
+        ' Gest_Err.
         If objConnection.State = ConnectionState.Open Then
             objConnection.Close()
         End If
@@ -339,6 +339,7 @@ Gest_Err:
             ' The log line uses no zero padding. For example, 9:05 is written as "Ora:9:5". Dates
             ' are written day/month/year.
             File.AppendAllText(Application.StartupPath & "\Error.log", Now.Day.ToString & "/" & Now.Month.ToString & "/" & Now.Year.ToString & " Ora:" & Now.Hour & ":" & Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             Exit Sub
         End If
 
