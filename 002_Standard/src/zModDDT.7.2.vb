@@ -78,12 +78,11 @@ Partial Public Class zModDDT
                 DataGridView1.Rows(r).Cells(7).Value = readers(7)
                 prezzo1 = (readers(4) * readers(5)) - readers(7) + ((readers(4) * readers(5) - readers(7)) * readers(6))
 
-                ' A discount (cell 7) whose whole part is not 0 takes this branch; Int truncates,
-                ' so a discount of 0.5 goes to the Else branch. Here the line total is price times
-                ' quantity, less the discount, plus VAT on that net amount. Example: price 10,
-                ' quantity 2, discount 4, rate 20 gives a net of 16, VAT of 3.2 and a total of
-                ' 19.2.
-                If Int(DataGridView1.Rows(r).Cells(7).Value) <> 0 Then
+                ' A discount (cell 7) other than 0 takes this branch. Here the line total is price
+                ' times quantity, less the discount, plus VAT on that net amount. Example: price
+                ' 10, quantity 2, discount 4, rate 20 gives a net of 16, VAT of 3.2 and a total
+                ' of 19.2.
+                If DataGridView1.Rows(r).Cells(7).Value <> 0 Then
                     Dim prezzodop, scontos, scontoperc, prezzoprimasenzaiva, prezzocomuneIVA As Double
                     Dim percentualeiva As Integer
                     prezzodop = DataGridView1.Rows(r).Cells(4).Value
@@ -164,6 +163,8 @@ Partial Public Class zModDDT
         If objConnection.State = ConnectionState.Open Then objConnection.Close()
 Descrizionerr:
         If Err.Number <> 0 Then
+            If reader IsNot Nothing AndAlso Not reader.IsClosed Then reader.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbNewLine _
                 & "Contattare il Fornitore del Software per segnalare l'errore.")
             File.AppendAllText(Application.StartupPath & "\Error.log", Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbNewLine)
@@ -221,7 +222,10 @@ Descrizionerr:
         readers.Close()
         If objConnectionbis.State = ConnectionState.Open Then objConnectionbis.Close()
 Descrizionerr:
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
         If Err.Number <> 0 Then
+            If reader IsNot Nothing AndAlso Not reader.IsClosed Then reader.Close()
+            If objConnectionbis.State = ConnectionState.Open Then objConnectionbis.Close()
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbNewLine _
                 & "Contattare il Fornitore del Software per segnalare l'errore.")
             File.AppendAllText(Application.StartupPath & "\Error.log", Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbNewLine)
@@ -296,6 +300,7 @@ Descrizionerr:
     ''' catches it here.
     ''' </summary>
     Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
+        If TextBox12.Text = "" Then Exit Sub
         Dim prezzolordo As Double = TextBox12.Text
         Dim percentualeiva As Integer
         Select Case ComboBox3.Text
@@ -328,6 +333,7 @@ Descrizionerr:
     ''' error. Writing the capped value runs this handler once more, and then it stays unchanged.
     ''' </summary>
     Private Sub TextBox1_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox1.TextChanged
+        If ComboBox9.Text = "" Then Exit Sub
         If (ComboBox9.Text = 11 Or ComboBox9.Text = 9 Or ComboBox9.Text = 4 Or ComboBox9.Text = 6) And TextBox1.Text <> "" Then
             If TextBox1.Text > 30 Then
                 TextBox1.Text = "30"
