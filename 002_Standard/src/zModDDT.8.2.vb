@@ -51,8 +51,8 @@ Partial Public Class zModDDT
         ' current culture.
         DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(1).Value * DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(4).Value
         CALCOLOSCONTO = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value
-        ' Only the integer part is tested, so a discount like "0,50" takes the Else branch.
-        If Int(TextBox14.Text) <> 0 Then
+        ' The whole value is tested, so only a discount of zero takes the Else branch.
+        If CDbl(TextBox14.Text) <> 0 Then
             PREZZOENTRODATAUNITARIO = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(4).Value
             SCONTOUNITARIO = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value
             APPO1 = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(1).Value
@@ -81,8 +81,9 @@ Partial Public Class zModDDT
             APPO3 = Math.Round(APPO4 * ALIQUOTA / 100, 2, MidpointRounding.AwayFromZero)
             ' Spreads the row discount over the units and applies VAT to the discounted unit
             ' price. With price 10, quantity 2, discount 4 and rate 20, the result is (10 + (10 -
-            ' 2) * 0.2) * 2 - 4 = 19.2. A quantity of 0 divides by zero here.
-            APPO2 = Math.Round((((PREZZOENTRODATAUNITARIO + (PREZZOENTRODATAUNITARIO - SCONTOUNITARIO / APPO1) * ALIQUOTA / 100) * APPO1) - SCONTOUNITARIO), 2, MidpointRounding.AwayFromZero)
+            ' 2) * 0.2) * 2 - 4 = 19.2. It is written without dividing by the quantity, so a
+            ' quantity of 0 is allowed.
+            APPO2 = Math.Round(PREZZOENTRODATAUNITARIO * APPO1 + (PREZZOENTRODATAUNITARIO * APPO1 - SCONTOUNITARIO) * ALIQUOTA / 100 - SCONTOUNITARIO, 2, MidpointRounding.AwayFromZero)
             DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(8).Value = APPO2
         Else
             ' Here the discount is taken off once per unit. With price 10, rate 10, discount 0 and
