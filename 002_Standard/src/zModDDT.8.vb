@@ -168,6 +168,8 @@ Partial Public Class zModDDT
 
         'In caso di Errore 
 chiudixerrore:
+        If drMyDirector IsNot Nothing AndAlso Not drMyDirector.IsClosed Then drMyDirector.Close()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
         'Errore generico
         If Err.Number <> 0 Then
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
@@ -241,9 +243,15 @@ chiudixerrore:
         If objConnectionbis.State = ConnectionState.Open Then
             objConnectionbis.Close()
         End If
+        If objConnection.State = ConnectionState.Open Then
+            objConnection.Close()
+        End If
         Exit Sub
         'In caso di Errore 
 chiudixerrore:
+        If drMyDirector IsNot Nothing AndAlso Not drMyDirector.IsClosed Then drMyDirector.Close()
+        If objConnectionbis.State = ConnectionState.Open Then objConnectionbis.Close()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
         'Errore generico
         If Err.Number <> 0 Then
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
@@ -312,7 +320,8 @@ chiudixerrore:
     End Sub
 
     Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
-        ' CDbl raises on empty or non-numeric text, and this handler has no error trap.
+        ' CDbl raises on non-numeric text, and this handler has no error trap.
+        If TextBox12.Text = "" Then Exit Sub
         Dim Prezzo As Double = CDbl(TextBox12.Text)
         Dim aliquota As Integer
         Dim cat As String = ComboBox3.Text
@@ -355,12 +364,12 @@ chiudixerrore:
     Private Sub TextBox1_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox1.TextChanged
         ' The day is capped at 30 when ComboBox9 is 4, 6, 9 or 11, at 29 when it is 2, and at 31
         ' otherwise. Setting Text raises this event again, and the second pass changes nothing.
-        If (ComboBox9.Text = 11 Or ComboBox9.Text = 9 Or ComboBox9.Text = 4 Or ComboBox9.Text = 6) And TextBox1.Text <> "" Then
+        If (Val(ComboBox9.Text) = 11 Or Val(ComboBox9.Text) = 9 Or Val(ComboBox9.Text) = 4 Or Val(ComboBox9.Text) = 6) And TextBox1.Text <> "" Then
             If TextBox1.Text > 30 Then
                 TextBox1.Text = "30"
             End If
         ElseIf TextBox1.Text <> "" Then
-            If ComboBox9.Text = 2 Then
+            If Val(ComboBox9.Text) = 2 Then
                 If Int(TextBox1.Text) > 29 Then
                     TextBox1.Text = "29"
                 End If
