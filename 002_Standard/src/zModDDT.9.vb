@@ -17,6 +17,7 @@ Partial Public Class zModDDT
             arrotond = ",00"
         End If
 
+        rr = 1.0 * TextBox14.Text
         DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(0).Value = ComboBox2.Text
         DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(1).Value = TextBox10.Text
         DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(2).Value = ComboBox5.Text
@@ -34,9 +35,9 @@ Partial Public Class zModDDT
         DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value = 1.0 * TextBox14.Text & arrotond
         DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(1).Value * DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(4).Value
         rr = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value
-        ' Only a discount whose whole part is non-zero takes this branch. A discount of 0,50 goes
+        ' Any non-zero discount takes this branch. A discount of 0 goes
         ' to the Else branch.
-        If Int(TextBox14.Text) <> 0 Then
+        If 1.0 * TextBox14.Text <> 0 Then
             Dim prez As Double = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(4).Value
             Dim impon, nsc1 As Double
             Dim n
