@@ -69,7 +69,9 @@ Partial Public Class zModFattura
         ' one, it starts at y 20 in 11pt bold at 25-unit steps.
         If System.IO.File.Exists(Logo) Then
             'Se esiste il file
-            e.Graphics.DrawImage(Image.FromFile(Logo), 40, 10, 200, 100)
+            Dim LogoImg As Image = Image.FromFile(Logo)
+            e.Graphics.DrawImage(LogoImg, 40, 10, 200, 100)
+            LogoImg.Dispose()
             riga = Leggi(1).ToString
             e.Graphics.DrawString(riga, fontDati, Brushes.Black, 40, 111)
             riga = Leggi(2).ToString & "   N° " & Leggi(3).ToString
@@ -345,11 +347,11 @@ Partial Public Class zModFattura
                     ' alignment, so "123,456" becomes "123,4". With no comma, IndexOf is −1 and
                     ' only the first character is kept.
                     IVAT = TotTot20.ToString.Substring(0, (TotTot20.ToString.IndexOf(",") + 2))
-                    ' Exactly one comma means there is a fractional part. The truncated text
-                    ' always ends one digit after the comma, so the first branch applies and one
-                    ' "0" is appended. With no comma, ",00" is appended instead.
+                    ' Exactly one comma means there is a fractional part. The full text decides
+                    ' the padding, so one "0" is appended only when a single digit follows the
+                    ' comma. With no comma, ",00" is appended instead.
                     If UBound(Split(TotTot20, ",")) = 1 Then
-                        If IVAT.LastIndexOf(",") = IVAT.Length - 2 Then
+                        If TotTot20.ToString.LastIndexOf(",") = TotTot20.ToString.Length - 2 Then
                             Spazi = 10
                             Zeri = "0"
                         Else
@@ -380,7 +382,7 @@ Partial Public Class zModFattura
                     FIVarr = Math.Round(FIVarr, 2, MidpointRounding.AwayFromZero)
                     PercFIVarr = FIVarr.ToString.Substring(0, (FIVarr.ToString.IndexOf(",") + 2))
                     If UBound(Split(FIVarr, ",")) = 1 Then
-                        If PercFIVarr.LastIndexOf(",") = PercFIVarr.Length - 2 Then
+                        If FIVarr.ToString.LastIndexOf(",") = FIVarr.ToString.Length - 2 Then
                             Spazi = 10
                             Zeri = "0"
                         Else
@@ -402,7 +404,7 @@ Partial Public Class zModFattura
 
                     Dim BT10 As String = TotTot10.ToString.Substring(0, (TotTot10.ToString.IndexOf(",") + 2))
                     If UBound(Split(TotTot10, ",")) = 1 Then
-                        If BT10.LastIndexOf(",") = BT10.Length - 2 Then
+                        If TotTot10.ToString.LastIndexOf(",") = TotTot10.ToString.Length - 2 Then
                             Spazi = 10
                             Zeri = "0"
                         Else
@@ -427,7 +429,7 @@ Partial Public Class zModFattura
                     FIVarr1 = Math.Round(FIVarr1, 2, MidpointRounding.AwayFromZero)
                     PercFIVarr1 = FIVarr1.ToString.Substring(0, (FIVarr1.ToString.IndexOf(",") + 2))
                     If UBound(Split(FIVarr1, ",")) = 1 Then
-                        If PercFIVarr1.LastIndexOf(",") = PercFIVarr1.Length - 2 Then
+                        If FIVarr1.ToString.LastIndexOf(",") = FIVarr1.ToString.Length - 2 Then
                             Spazi = 10
                             Zeri = "0"
                         Else
@@ -449,7 +451,7 @@ Partial Public Class zModFattura
 
                     Dim BT2 As String = Tot1.ToString.Substring(0, (Tot1.ToString.IndexOf(",") + 2))
                     If UBound(Split(Tot1, ",")) = 1 Then
-                        If BT2.LastIndexOf(",") = BT2.Length - 2 Then
+                        If Tot1.ToString.LastIndexOf(",") = Tot1.ToString.Length - 2 Then
                             Spazi = 10
                             Zeri = "0"
                         Else
@@ -475,7 +477,7 @@ Partial Public Class zModFattura
                     PercFIVarr2 = FIVarr2.ToString.Substring(0, (FIVarr2.ToString.IndexOf(",") + 2))
 
                     If UBound(Split(FIVarr2, ",")) = 1 Then
-                        If PercFIVarr2.LastIndexOf(",") = PercFIVarr2.Length - 2 Then
+                        If FIVarr2.ToString.LastIndexOf(",") = FIVarr2.ToString.Length - 2 Then
                             Spazi = 10
                             Zeri = "0"
                         Else
@@ -496,7 +498,7 @@ Partial Public Class zModFattura
 
                     Dim BT22 As String = Tot2.ToString.Substring(0, (Tot2.ToString.IndexOf(",") + 2))
                     If UBound(Split(BT22, ",")) = 1 Then
-                        If BT22.LastIndexOf(",") = BT22.Length - 2 Then
+                        If Tot2.ToString.LastIndexOf(",") = Tot2.ToString.Length - 2 Then
                             Spazi = 10
                             Zeri = "0"
                         Else
@@ -521,7 +523,7 @@ Partial Public Class zModFattura
                     FIVarr3 = Math.Round(FIVarr3, 2, MidpointRounding.AwayFromZero)
                     PercFIVarr3 = FIVarr3.ToString.Substring(0, (FIVarr3.ToString.IndexOf(",") + 2))
                     If UBound(Split(FIVarr3, ",")) = 1 Then
-                        If PercFIVarr3.LastIndexOf(",") = PercFIVarr3.Length - 2 Then
+                        If FIVarr3.ToString.LastIndexOf(",") = FIVarr3.ToString.Length - 2 Then
                             Spazi = 10
                             Zeri = "0"
                         Else
@@ -547,7 +549,7 @@ Partial Public Class zModFattura
             TotPiva = TotTot0 + TotTot4 + TotFIV3 + TotPiva1
             IVAT = TotPiva.ToString.Substring(0, (TotPiva.ToString.IndexOf(",") + 2))
             If UBound(Split(TotPiva, ",")) = 1 Then
-                If IVAT.LastIndexOf(",") = IVAT.Length - 2 Then
+                If TotPiva.ToString.LastIndexOf(",") = TotPiva.ToString.Length - 2 Then
                     Spazi = 10
                     Zeri = "0"
                 Else
@@ -573,7 +575,7 @@ Partial Public Class zModFattura
             IVAT = TotImpInt.ToString.Substring(0, (TotImpInt.ToString.IndexOf(",") + 2))
 
             If UBound(Split(TotImpInt, ",")) = 1 Then
-                If IVAT.LastIndexOf(",") = IVAT.Length - 2 Then
+                If TotImpInt.ToString.LastIndexOf(",") = TotImpInt.ToString.Length - 2 Then
                     Spazi = 10
                     Zeri = "0"
                 Else
@@ -600,9 +602,9 @@ Partial Public Class zModFattura
             ' box raises a conversion error and the page ends through L0. Example: 500 − 50 + 10 +
             ' 0 + 5 = 465.
             TotTot = TotImpInt - TotPiva + (TextBox15.Text * 1) + (TextBox16.Text * 1) + (TextBox17.Text * 1)
-            IVATot = TotTot.ToString.Substring(0, (IVATot.ToString.IndexOf(",") + 2))
+            IVATot = TotTot.ToString.Substring(0, (TotTot.ToString.IndexOf(",") + 2))
             If UBound(Split(TotTot, ",")) = 1 Then
-                If IVATot.LastIndexOf(",") = IVATot.Length - 2 Then
+                If TotTot.ToString.LastIndexOf(",") = TotTot.ToString.Length - 2 Then
                     Spazi = 10
                     Zeri = "0"
                 Else
@@ -628,7 +630,7 @@ Partial Public Class zModFattura
             IVAA = FIVarr + FIVarr1 + FIVarr2 + FIVarr3
             IVAT = IVAA.ToString.Substring(0, (IVAA.ToString.IndexOf(",") + 2))
             If UBound(Split(IVAA, ",")) = 1 Then
-                If IVAT.LastIndexOf(",") = IVAT.Length - 2 Then
+                If IVAA.ToString.LastIndexOf(",") = IVAA.ToString.Length - 2 Then
                     Spazi = 10
                     Zeri = "0"
                 Else
@@ -760,6 +762,9 @@ L0:
             ' Err.Erl reports a line only when statements carry numeric line labels. The date is
             ' logged as day/month/year without zero padding.
             System.IO.File.AppendAllText(Application.StartupPath & "\Error.log", Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - " & "Error Number: " & CStr(Err.Number) & " Line:" & CStr(Err.Erl) & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
+            If FattureR IsNot Nothing Then FattureR.Close()
+            If Leggi IsNot Nothing Then Leggi.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
 
         End If
     End Sub
