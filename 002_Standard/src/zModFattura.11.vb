@@ -228,9 +228,9 @@ Partial Public Class zModFattura
         Next
 
         'RECUPERO L'ULTIMA FATTURA INSERITA
-        Query = "SELECT max(ID) FROM Fatture WHERE Circuito=@Circuito"
-        ' Table01 and Table03 are keyed by the highest Fatture ID of this Circuito, read after the
-        ' inserts above, not by finoame.
+        Query = "SELECT ID FROM Fatture WHERE ID=" & CStr(cmd1666.LastInsertedId) & " AND Circuito=@Circuito"
+        ' Table01 and Table03 are keyed by the ID of the Fatture row inserted above on this
+        ' connection, read back after the line inserts, not by finoame.
         cmd = New MySqlCommand(Query, Connessione)
         cmd.Parameters.AddWithValue("@Circuito", Principale.TextBoxCircuitoFatture.Text)
         myReader = cmd.ExecuteReader
@@ -297,6 +297,12 @@ Partial Public Class zModFattura
 
 ErrorHandler:
         'Call that error handler
+        If Not reader Is Nothing AndAlso Not reader.IsClosed Then reader.Close()
+        If Not myReader Is Nothing AndAlso Not myReader.IsClosed Then myReader.Close()
+        If Not reader133 Is Nothing AndAlso Not reader133.IsClosed Then reader133.Close()
+        If Connessione.State = ConnectionState.Open Then
+            Connessione.Close()
+        End If
         If Err.Number <> 0 Then
             ' The message is shown, then a line with date, time, error number and description is
             ' appended to Error.log in the application folder.
