@@ -261,11 +261,11 @@ direrrore:
         ' Column 5 of the new line goes into the rate's column 0, column 7 into columns 2 and 3 of
         ' the rate row and the grand totals' first cell, and column 8 into the rate's column 3 and
         ' the grand totals' second cell.
-        DataGridView2.Rows(quale).Cells(0).Value = (DataGridView2.Rows(quale).Cells(0).Value + DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(5).Value) * 1
+        DataGridView2.Rows(quale).Cells(0).Value = DataGridView2.Rows(quale).Cells(0).Value + (DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(5).Value * 1)
         ' Multiplying the cell by 1 turns its text into a number, so + adds instead of joining
         ' strings. Text such as "12,50" is parsed with the current culture's decimal separator.
         DataGridView2.Rows(quale).Cells(2).Value = DataGridView2.Rows(quale).Cells(2).Value + (DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value * 1)
-        DataGridView2.Rows(quale).Cells(3).Value = (DataGridView2.Rows(quale).Cells(3).Value + DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(8).Value) * 1
+        DataGridView2.Rows(quale).Cells(3).Value = DataGridView2.Rows(quale).Cells(3).Value + (DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(8).Value * 1)
         ' The grand totals get the same line values as the rate row, so row 0 of DataGridView3
         ' stays the sum of the four rate rows.
         DataGridView3.Rows(0).Cells(0).Value = DataGridView3.Rows(0).Cells(0).Value + (DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value * 1)
