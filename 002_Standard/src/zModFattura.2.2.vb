@@ -61,9 +61,9 @@ Partial Public Class zModFattura
         DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value = 1 * CDbl(TextBox14.Text) & virgola
         DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(5).Value = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(1).Value * DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(4).Value
         calcolo = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(5).Value - DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value
-        ' Int truncates, so an amount such as "0,50" takes the other branch, where it is
-        ' subtracted from every unit.
-        If Int(TextBox14.Text) <> 0 Then
+        ' Any nonzero amount, whole or fractional, takes this branch, where it is subtracted
+        ' once.
+        If CDbl(TextBox14.Text) <> 0 Then
             '*******Resa Fustini
             resoalfornitore = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(9).Value
             sospeso = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value
@@ -71,7 +71,7 @@ Partial Public Class zModFattura
             FIVA = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(6).Value
             calcolo1 = Math.Round(resoalfornitore * totreso - sospeso, 2, MidpointRounding.AwayFromZero)
             calcolo2 = Math.Round((calcolo1 * FIVA) / 100, 2, MidpointRounding.AwayFromZero)
-            ' Line total when the cell 7 amount has a nonzero whole part. VAT is charged on the
+            ' Line total when the cell 7 amount is nonzero. VAT is charged on the
             ' cell 9 price less that amount's share per unit, then the amount is taken off once.
             ' With price 10, cell 1 = 2, amount 4 and VAT 22: (10 + (10 - 2) × 0.22) × 2 - 4 =
             ' 19.52.
@@ -82,7 +82,7 @@ Partial Public Class zModFattura
             arrotondato = Math.Round(valore, 3, MidpointRounding.AwayFromZero)
             ' The value goes through text and back to Double, so the ",00" suffix parses back to
             ' the same number only where the decimal separator is a comma.
-            valore = arrotondato.ToString & virgola
+            valore = arrotondato.ToString & IIf(UBound(Split(TextBox12.Text, ",")) = 1, "", ",00")
             ' Line total in this branch: per-unit price plus VAT, less cell 7, rounded to cents,
             ' then times cell 1 and rounded again. With price 10, VAT 22, amount 0 and cell 1 = 3:
             ' (10 + 2.2 - 0) × 3 = 36.60.
