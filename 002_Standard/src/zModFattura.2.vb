@@ -98,9 +98,11 @@ Partial Public Class zModFattura
 ' A normal run also falls through to this label. Err.Number is then 0, so the sub exits without a
 ' message.
 errorHandler:
-        ' An error jumps here before the connection is closed, so the next call finds it still
-        ' open and skips Open.
+        ' An error jumps here before the connection is closed, so the reader and connection are
+        ' closed here.
         If Err.Number <> Nothing Then
+            If dataReader IsNot Nothing AndAlso Not dataReader.IsClosed Then dataReader.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox(("Unexpected error" & Err.Number.ToString) + " in Form " & Name.ToString + vbNewLine & _
             "Contattare il Fornitore del Software per segnalare l'errore.")
 
@@ -189,6 +191,8 @@ errorHandler:
         If objConnectionbis.State = ConnectionState.Open Then objConnectionbis.Close()
 errorHandler:
         If Err.Number <> Nothing Then
+            If dataReader IsNot Nothing AndAlso Not dataReader.IsClosed Then dataReader.Close()
+            If objConnectionbis.State = ConnectionState.Open Then objConnectionbis.Close()
             MsgBox(("Unexpected error" & Err.Number.ToString) + " in Form " & Name.ToString + vbNewLine & _
             "Contattare il Fornitore del Software per segnalare l'errore.")
 
