@@ -37,6 +37,12 @@ Partial Public Class zModFattura
 
         Exit Sub
 wronghappened:
+        If datareader IsNot Nothing AndAlso Not datareader.IsClosed Then
+            datareader.Close()
+        End If
+        If objConnection.State = ConnectionState.Open Then
+            objConnection.Close()
+        End If
         If Err.Number <> 0 Then
 
 
