@@ -107,8 +107,8 @@ errorhandler:
         scontoriga = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(5).Value - DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value
 
         'colonna prezzo ivato aggiustato: arrotondato
-        If Int(TextBox14.Text) <> 0 Then
-            ' Int takes only the integer part, so a discount below 1 such as 0,50 goes to the else
+        If CDbl(TextBox14.Text) <> 0 Then
+            ' Any discount other than zero, including one below 1 such as 0,50, takes this
             ' branch.
             prezzounitariopuro = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(9).Value
             prezzoscontoDIFF = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value
@@ -126,9 +126,9 @@ errorhandler:
             DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(8).Value = importoDIFF
         Else
             Double.TryParse(TextBox12.Text, prezzounitario)
-            prezzounitario = Math.Round(prezzounitario, 3, MidpointRounding.AwayFromZero).ToString & Z ' prezzo senza sconto
-            ' With a zero discount integer part, any discount is taken off once per unit before
-            ' multiplying by the quantity. For example, price 10, rate 22, quantity 2 give
+            prezzounitario = Math.Round(prezzounitario, 3, MidpointRounding.AwayFromZero) ' prezzo senza sconto
+            ' With no discount, the price plus VAT is rounded and then multiplied by the
+            ' quantity. For example, price 10, rate 22, quantity 2 give
             ' round(10 + 2,20) × 2 = 24,40.
             DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(8).Value = Math.Round(Math.Round((prezzounitario + (DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(9).Value * (DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(6).Value / 100))) - DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value, 2, MidpointRounding.AwayFromZero) * DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(1).Value, 2, MidpointRounding.AwayFromZero)
 
@@ -247,7 +247,15 @@ errorhandler:
         Dim I As Integer
 
         ' Stops at the first row with rate "0". If there is none, the state set by the last row
-        ' stays. With an empty grid nothing changes.
+        ' stays. With an empty grid the state is reset to not exempt.
+        If DataGridView1.RowCount = 0 Then
+            ARTIVA = 0
+            ComboBox6.Enabled = True
+            ComboBox6.Visible = False
+            TextBox13.Visible = False
+            Label17.Visible = False
+            Label18.Visible = False
+        End If
         For I = 0 To DataGridView1.RowCount - 1
             If DataGridView1.Rows(I).Cells(6).Value = "0" Then
                 ARTIVA = 1
@@ -361,6 +369,8 @@ errorhandler:
 
 errorhandler:
         If Err.Number Then
+            If objDataReader1 IsNot Nothing AndAlso Not objDataReader1.IsClosed Then objDataReader1.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             File.AppendAllText(Application.StartupPath & "\Error.log", Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
             Exit Sub
