@@ -102,8 +102,8 @@ Partial Public Class zModFattura
 
         appo = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value
 
-        ' Int truncates, so a value such as 0,50 in TextBox14 takes the second branch.
-        If Int(TextBox14.Text) <> 0 Then
+        ' Any discount other than 0, one below 1 included, takes this branch.
+        If CDbl(TextBox14.Text) <> 0 Then
             Dim prezzo As Double
             Dim qta As Double
             Dim iva As Integer
@@ -123,7 +123,7 @@ Partial Public Class zModFattura
 
         Else
             Double.TryParse(TextBox12.Text, sconto)
-            sconto = Math.Round(sconto, 3, MidpointRounding.AwayFromZero).ToString & appo2
+            sconto = Math.Round(sconto, 3, MidpointRounding.AwayFromZero).ToString & If(a2 = 1, "", ",00")
             ' For example, sconto 100, cell 9 at 100, rate 22, cell 7 at 0 and cell 1 at 2 give
             ' (100 + 22 - 0) * 2 = 244.
             DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(8).Value = Math.Round(Math.Round(sconto + DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(9).Value * (DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(6).Value / 100) - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value, 2, MidpointRounding.AwayFromZero) * DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(1).Value, 2, MidpointRounding.AwayFromZero)
