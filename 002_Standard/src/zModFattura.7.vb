@@ -394,6 +394,9 @@ ERRORE:
 
         Exit Sub
 ERRORE:
+        If objConnection.State = ConnectionState.Open Then
+            objConnection.Close()
+        End If
         If Err.Number <> 0 Then
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             System.IO.File.AppendAllText(Application.StartupPath & "\Error.log", Now.Day.ToString & "/" & Now.Month.ToString & "/" & Now.Year.ToString & " Ora:" & Now.Hour & ":" & Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
@@ -409,9 +412,9 @@ ERRORE:
         If objConnection.State = ConnectionState.Closed Then
             objConnection.Open()
         End If
+        Dim objReaderIVA As MySqlDataReader = Nothing
         Try
             Dim objCommandIVA As MySqlCommand
-            Dim objReaderIVA As MySqlDataReader
             Dim sqlIVA
             sqlIVA = "SELECT iva1,iva2,iva3,iva4 FROM IvaFatture WHERE IDfattura=" & IDF & ""
             objCommandIVA = New MySqlCommand(sqlIVA, objConnection)
@@ -424,6 +427,9 @@ ERRORE:
             riempiiva(objReaderIVA(0), objReaderIVA(1), objReaderIVA(2), objReaderIVA(3))
             objReaderIVA.Close()
         Catch ex As Exception
+            If objReaderIVA IsNot Nothing AndAlso Not objReaderIVA.IsClosed Then
+                objReaderIVA.Close()
+            End If
             DataGridView2.Rows(0).Cells(1).Value = FIVA1 & "%"
             DataGridView2.Rows(1).Cells(1).Value = FIVA2 & "%"
             DataGridView2.Rows(2).Cells(1).Value = FIVA3 & "%"
