@@ -263,9 +263,9 @@ MYERR:
         ' 20.
         DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(1).Value * DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(4).Value
         Dim ds As Double = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value
-        ' Int truncates, so a deduction between 0 and 1 (for example "0,50") takes the Else
-        ' branch.
-        If Int(TextBox14.Text) <> 0 Then
+        ' Any deduction other than zero, including one between 0 and 1 (for example "0,50"),
+        ' takes this branch.
+        If CDbl(TextBox14.Text) <> 0 Then
             Dim unot As Double = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(9).Value
             Dim impostato As Double = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value
             Dim nq As Double = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(1).Value
@@ -279,7 +279,7 @@ MYERR:
             DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(8).Value = prezzo2
         Else
             Double.TryParse(TextBox12.Text, prezzo)
-            prezzo = Math.Round(prezzo, 3, MidpointRounding.AwayFromZero).ToString & magg
+            prezzo = Math.Round(prezzo, 3, MidpointRounding.AwayFromZero)
             ' This branch works per unit: price plus VAT on the three-decimal price, minus cell 7,
             ' rounded, then times the quantity. For example, with price 10, rate 22 and quantity
             ' 2, (10 + 2,2) × 2 = 24,40.
