@@ -283,6 +283,9 @@ errorHandler: ' error handler
 
         Exit Sub
 errorHandler: ' error handler 
+        If objConnection.State <> ConnectionState.Closed Then
+            objConnection.Close()
+        End If
         MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
         File.AppendAllText(Application.StartupPath & "\Error.log",
                            Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString _
@@ -328,6 +331,12 @@ errorHandler: ' error handler
 
         Exit Sub
 errorHandler: ' error handler 
+        If Lettore IsNot Nothing AndAlso Not Lettore.IsClosed Then
+            Lettore.Close()
+        End If
+        If objConnection.State <> ConnectionState.Closed Then
+            objConnection.Close()
+        End If
         MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
         File.AppendAllText(Application.StartupPath & "\Error.log",
                            Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString _
