@@ -37,6 +37,10 @@ Partial Public Class zModFatturaR
                         ' Every recomputed line is booked into summary row 3.
                         kindice = 3
                         fiv = FIVA4
+                        ' Price and quantity are read before the totals change, so text that is
+                        ' not a number stops here and leaves the totals as they were.
+                        ricalcolo = DataGridView1.Rows(i).Cells(4).Value
+                        w = DataGridView1.Rows(i).Cells(1).Value
                         DataGridView2.Rows(kindice).Cells(0).Value = Math.Round(DataGridView2.Rows(kindice).Cells(0).Value - DataGridView1.Rows(i).Cells(5).Value, 2, MidpointRounding.AwayFromZero)
                         DataGridView2.Rows(kindice).Cells(2).Value = Math.Round(DataGridView2.Rows(kindice).Cells(2).Value - DataGridView1.Rows(i).Cells(7).Value, 2, MidpointRounding.AwayFromZero)
                         DataGridView2.Rows(kindice).Cells(3).Value = Math.Round(DataGridView2.Rows(kindice).Cells(3).Value - DataGridView1.Rows(i).Cells(8).Value, 2, MidpointRounding.AwayFromZero)
