@@ -401,7 +401,7 @@ Partial Public Class zModFatturaR
             End If
             e.Graphics.DrawString(TOTTOT & Y, Font, Brushes.Black, 90 - (Int(K.ToString.Length) * 5) + X, 807)
             ' CDbl on an empty or non-numeric box raises an error and jumps to L0. The page stops
-            ' there, and the paging fields and the connection are left as they were.
+            ' there, and the paging fields are left as they were.
             ImponibileStampa = (TOTTOT - Totale) + (CDbl(TextBox15.Text) * 1) + (CDbl(TextBox16.Text) * 1) + (CDbl(TextBox17.Text) * 1)
             K1 = ImponibileStampa.ToString.Substring(0, ImponibileStampa.ToString.IndexOf(",") + 2)
 
@@ -516,6 +516,9 @@ Partial Public Class zModFatturaR
 
 ' Normal flow also reaches this label. Err.Number is zero then, so nothing is shown or logged.
 L0:
+        If CmdCAPr IsNot Nothing AndAlso Not CmdCAPr.IsClosed Then CmdCAPr.Close()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
+        Font1.Dispose() : Font.Dispose() : FontI.Dispose() : Font2.Dispose() : Font3.Dispose() : Fontp7.Dispose()
         If Err.Number <> 0 Then
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             ' Err.Erl is zero unless statements carry line numbers. Date parts are written without
