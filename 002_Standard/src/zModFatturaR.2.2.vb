@@ -278,11 +278,11 @@ ultima_cifra6:
         End Select
 
         'imponibile
-        DataGridView2.Rows(intRiga).Cells(0).Value = (DataGridView2.Rows(intRiga).Cells(0).Value + DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(5).Value) * 1
+        DataGridView2.Rows(intRiga).Cells(0).Value = DataGridView2.Rows(intRiga).Cells(0).Value + (DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(5).Value * 1)
         'iva
         DataGridView2.Rows(intRiga).Cells(2).Value = DataGridView2.Rows(intRiga).Cells(2).Value + (DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value * 1)
         'totale
-        DataGridView2.Rows(intRiga).Cells(3).Value = (DataGridView2.Rows(intRiga).Cells(3).Value + DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(8).Value) * 1
+        DataGridView2.Rows(intRiga).Cells(3).Value = DataGridView2.Rows(intRiga).Cells(3).Value + (DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(8).Value * 1)
 
 
         ' Column 0 of DataGridView3 keeps the VAT for all rates and column 1 keeps the grand
