@@ -151,6 +151,8 @@ Errore:
         If objConnectionbis.State = ConnectionState.Open Then objConnectionbis.Close()
 Errore:
         If Err.Number Then
+            If reader0 IsNot Nothing AndAlso Not reader0.IsClosed Then reader0.Close()
+            If objConnectionbis.State = ConnectionState.Open Then objConnectionbis.Close()
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim filepath As String = Application.StartupPath & "\Error.log"
             File.AppendAllText(filepath, DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
