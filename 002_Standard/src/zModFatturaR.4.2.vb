@@ -34,6 +34,12 @@ Partial Public Class zModFatturaR
 ' shown or logged.
 Sh:
         If Err.Number <> 0 Then
+            If objReader IsNot Nothing Then
+                objReader.Close()
+            End If
+            If objConnection.State = ConnectionState.Open Then
+                objConnection.Close()
+            End If
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             ' Each error appends one line to Error.log in the program folder. Date and time parts
             ' are not zero-padded, so 9:07 is written as 9:7.
@@ -56,6 +62,7 @@ Sh:
     ''' come first because every later statement is keyed on NFFU.
     ''' </summary>
     Private Sub emettifattura()
+        On Error GoTo Sh
         Dim Prezzo3 As Double
         Dim objCommand As MySqlCommand
         Dim giorn As Date
@@ -361,7 +368,11 @@ Sh:
             objConnection.Close()
         End If
 
+Sh:
         If Err.Number <> 0 Then
+            If objConnection.State = ConnectionState.Open Then
+                objConnection.Close()
+            End If
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim correntFile As String = Application.StartupPath & "\Error.log"
             File.AppendAllText(correntFile, DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
@@ -379,8 +390,8 @@ Sh:
     End Sub
 
     Private Sub TextBox15_MouseClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBox15.MouseClick
-        If TextBox12.Text = "0,00" Then
-            TextBox12.Text = ""
+        If TextBox15.Text = "0,00" Then
+            TextBox15.Text = ""
         End If
     End Sub
 
@@ -392,8 +403,8 @@ Sh:
     End Sub
 
     Private Sub TextBox16_MouseClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBox16.MouseClick
-        If TextBox12.Text = "0,00" Then
-            TextBox12.Text = ""
+        If TextBox16.Text = "0,00" Then
+            TextBox16.Text = ""
         End If
     End Sub
 
@@ -405,8 +416,8 @@ Sh:
     End Sub
 
     Private Sub TextBox17_MouseClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBox17.MouseClick
-        If TextBox12.Text = "0,00" Then
-            TextBox12.Text = ""
+        If TextBox17.Text = "0,00" Then
+            TextBox17.Text = ""
         End If
     End Sub
 
