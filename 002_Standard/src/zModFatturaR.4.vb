@@ -83,6 +83,7 @@ Partial Public Class zModFatturaR
 ErrorHandler:
         If Err.Number Then ' Error occurred.
 
+            objConnection.Close()
             ' The user sees only the error number; the description goes to Error.log beside the
             ' executable.
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
@@ -120,6 +121,7 @@ ErrorHandler:
 ErrorHandler:
         ' Normal flow falls through to this label as well; an Err.Number of 0 means no error.
         If Err.Number Then ' Error occurred.
+            objConnection.Close()
 
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             'scrive dati nel file 
@@ -320,9 +322,9 @@ ErrorHandler:
         Dim importo As Double
         Dim limite As Double
 
-        ' The limit is the unit price alone, but a negative price still lifts the check.
+        ' The limit is unit price times quantity, and a negative price still lifts the check.
         importo = (TextBox14.Text)
-        limite = TextBox12.Text
+        limite = TextBox12.Text * 1 * TextBox10.Text
         If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And (importo <= limite Or limite < 0) Then
             Button5.Enabled = True
         Else
