@@ -197,10 +197,10 @@ Partial Public Class zModFatturaR
         ' The connection is opened before the Try, so a failed Open is caught by the caller, not
         ' here.
         If objConnection.State = ConnectionState.Closed Then objConnection.Open()
+        Dim rdr As MySql.Data.MySqlClient.MySqlDataReader = Nothing
         Try
             Dim cmdstring = "SELECT iva1,iva2,iva3,iva4 FROM IvaFattureR WHERE IDfattura=" & IDF & ""
             Dim cmd As New MySql.Data.MySqlClient.MySqlCommand(cmdstring, objConnection)
-            Dim rdr As MySql.Data.MySqlClient.MySqlDataReader
             rdr = cmd.ExecuteReader()
             rdr.Read()
 
@@ -211,6 +211,7 @@ Partial Public Class zModFatturaR
             riempiiva(rdr.Item(0), rdr.Item(1), rdr.Item(2), rdr.Item(3))
             rdr.Close()
         Catch ex As Exception
+            If rdr IsNot Nothing AndAlso Not rdr.IsClosed Then rdr.Close()
             DataGridView2.Rows(0).Cells(1).Value = CStr(FIVA1) & "%"
             DataGridView2.Rows(1).Cells(1).Value = CStr(FIVA2) & "%"
             DataGridView2.Rows(2).Cells(1).Value = CStr(FIVA3) & "%"
@@ -398,6 +399,8 @@ Partial Public Class zModFatturaR
                 File.AppendAllText(path, System.DateTime.Now.Day.ToString() & "/" & System.DateTime.Now.Month.ToString() & "/" & System.DateTime.Now.Year.ToString() & " Ora:" & System.DateTime.Now.Hour & ":" & System.DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & Chr(13) & Chr(10))
             End If
         Catch
+            ' Closing the connection also closes any reader still open on it.
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             If Err.Number Then
                 MsgBox("Unexpected error" & Err.Number.ToString &
                 " in Form " & Me.Name.ToString & vbCrLf &
