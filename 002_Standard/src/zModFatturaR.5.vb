@@ -118,8 +118,8 @@ errgah:
         Dim prezzos, prezzosconimole, totalesconmole, importotot, quantita As Double
         Dim prez As Object
         prezzos = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(5).Value - DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value
-        ' Int truncates, so a value below 1 such as "0,5" takes the per-unit branch below.
-        If Int(TextBox14.Text) <> 0 Then
+        ' Any non-zero discount, including one below 1 such as "0,5", takes this branch.
+        If CDbl(TextBox14.Text) <> 0 Then
             prezzosconimole = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(9).Value
             quantita = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value
             importotot = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(1).Value
@@ -133,7 +133,7 @@ errgah:
             DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(8).Value = prez
         Else
             Double.TryParse(TextBox12.Text, pppp)
-            pppp = Math.Round(pppp, 3, MidpointRounding.AwayFromZero).ToString & FRISOCONTROLLO
+            pppp = Math.Round(pppp, 3, MidpointRounding.AwayFromZero)
 
             ' Here the price is taxed and reduced by cell 7 per unit, then rounded to cents, and
             ' only then multiplied by cell 1. For example, 12,345 at 22% with cell 7 = 0 gives
@@ -347,7 +347,7 @@ errgah:
         End If
         Dim codesterno As String
         Dim conn3 As MySqlCommand
-        Dim rsTmp As MySqlDataReader
+        Dim rsTmp As MySqlDataReader = Nothing
         Dim sSQL2 As String
         codesterno = ComboBox5.Text
         sSQL2 = "SELECT * " & "FROM Materiale " & "WHERE CodEsterno=@codesterno"
@@ -365,6 +365,12 @@ errgah:
         End If
 errgah:
         If Err.Number <> 0 Then
+            If rsTmp IsNot Nothing AndAlso Not rsTmp.IsClosed Then
+                rsTmp.Close()
+            End If
+            If objConnection.State = ConnectionState.Open Then
+                objConnection.Close()
+            End If
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
 
             File.AppendAllText(Application.StartupPath & "\Error.log", DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & _
