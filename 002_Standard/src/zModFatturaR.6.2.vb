@@ -94,10 +94,8 @@ Partial Public Class zModFatturaR
                     valoreriga = objreaderrighe(4) * objreaderrighe(5) - objreaderrighe(7) + _
                         (objreaderrighe(4) * objreaderrighe(5) - objreaderrighe(7)) * objreaderrighe(6)
 
-                    ' Int truncates, so a discount between 0 and 1 also takes the Else branch.
-                    ' There it is subtracted from the unit gross price before multiplying by the
-                    ' quantity.
-                    If Int(DataGridView1.Rows(ct3).Cells(7).Value) <> 0 Then
+                    ' Any discount other than 0, one below 1 included, takes this branch.
+                    If DataGridView1.Rows(ct3).Cells(7).Value <> 0 Then
                         Dim sconto As Double = DataGridView1.Rows(ct3).Cells(7).Value
                         Dim quantita As Double = DataGridView1.Rows(ct3).Cells(1).Value
                         ' Converting to Integer rounds rather than truncates, so a stored rate of
@@ -189,6 +187,16 @@ Partial Public Class zModFatturaR
                 Dim a1() As String = {DateTime.Now.Day.ToString, "/", DateTime.Now.Month.ToString, "/", DateTime.Now.Year.ToString, " Ora:", DateTime.Now.Hour, ":", DateTime.Now.Minute, " - Error Number: ", CStr(Err.Number), " Line:", CStr(Err.Erl), " in Form ", Me.Name.ToString, " - Descrizione Tecnica: ", Err.Description, vbCrLf}
                 IO.File.AppendAllText(target, String.Concat(a1))
                 Exit Sub
+            End If
+        Finally
+            If objreaderrighe IsNot Nothing AndAlso Not objreaderrighe.IsClosed Then
+                objreaderrighe.Close()
+            End If
+            If objreadermassimo IsNot Nothing AndAlso Not objreadermassimo.IsClosed Then
+                objreadermassimo.Close()
+            End If
+            If objConnection.State = ConnectionState.Open Then
+                objConnection.Close()
             End If
         End Try
     End Sub
@@ -387,6 +395,13 @@ Partial Public Class zModFatturaR
                 Dim a1() As String = {DateTime.Now.Day.ToString, "/", DateTime.Now.Month.ToString, "/", DateTime.Now.Year.ToString, " Ora:", DateTime.Now.Hour, ":", DateTime.Now.Minute, " - Error Number: ", CStr(Err.Number), " Line:", CStr(Err.Erl), " in Form ", Me.Name.ToString, " - Descrizione Tecnica: ", Err.Description, vbCrLf}
                 IO.File.AppendAllText(target, String.Concat(a1))
                 Exit Sub
+            End If
+        Finally
+            If objreadermassimo IsNot Nothing AndAlso Not objreadermassimo.IsClosed Then
+                objreadermassimo.Close()
+            End If
+            If objConnection.State = ConnectionState.Open Then
+                objConnection.Close()
             End If
         End Try
     End Sub
