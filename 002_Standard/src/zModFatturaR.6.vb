@@ -16,6 +16,7 @@ Partial Public Class zModFatturaR
     ''' the change. Each step reuses the ID from the first.
     ''' </summary>
     Private Sub emettifattura()
+        On Error GoTo errore
         Dim RichiestaFattura As MySql.Data.MySqlClient.MySqlCommand
         Dim RispostaFattura As MySql.Data.MySqlClient.MySqlDataReader
         Dim RispostaFatturaVecchia As MySql.Data.MySqlClient.MySqlDataReader
@@ -338,6 +339,7 @@ Partial Public Class zModFatturaR
             objConnection.Close()
         End If
 
+errore:
         If objConnection.State = ConnectionState.Open Then
             objConnection.Close()
         End If
@@ -484,6 +486,12 @@ errore:
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbNewLine & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim PercorsoAll As String = Application.StartupPath & "\Error.log"
             IO.File.AppendAllText(PercorsoAll, Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbNewLine)
+        End If
+        If Risposta IsNot Nothing AndAlso Not Risposta.IsClosed Then
+            Risposta.Close()
+        End If
+        If objConnection.State = ConnectionState.Open Then
+            objConnection.Close()
         End If
     End Sub
 End Class
