@@ -79,11 +79,11 @@ Partial Public Class zModFatturaR
 
         ' Cells 5, 7 and 8 of the current invoice line are added to cells 0, 2 and 3 of that
         ' rate's row.
-        DataGridView2.Rows(fiumo).Cells(0).Value = (DataGridView2.Rows(fiumo).Cells(0).Value + DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value) * 1
+        DataGridView2.Rows(fiumo).Cells(0).Value = DataGridView2.Rows(fiumo).Cells(0).Value + (DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value * 1)
         ' Multiplying by 1 makes the cell value a number, so + adds the amounts instead of joining
         ' the text.
         DataGridView2.Rows(fiumo).Cells(2).Value = DataGridView2.Rows(fiumo).Cells(2).Value + (DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value * 1)
-        DataGridView2.Rows(fiumo).Cells(3).Value = (DataGridView2.Rows(fiumo).Cells(3).Value + DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(8).Value) * 1
+        DataGridView2.Rows(fiumo).Cells(3).Value = DataGridView2.Rows(fiumo).Cells(3).Value + (DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(8).Value * 1)
 
         'TOTALI MODIFICATI
 
