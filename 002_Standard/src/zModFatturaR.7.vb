@@ -381,6 +381,9 @@ errHandler:
 
             Dim fileName As String = Application.StartupPath & "\Error.log"
             IO.File.AppendAllText(fileName, (Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute) & " - " & "Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - " & "Descrizione Tecnica: " & Err.Description & vbNewLine)
+            If objConnection.State = ConnectionState.Open Then
+                objConnection.Close()
+            End If
             Exit Sub
         Else
         End If
@@ -498,7 +501,7 @@ errHandler:
                     ' The amount comes from the per-unit price and is rounded to 2 decimals before
                     ' it is multiplied by the quantity. Example: 10 + 2.20 - 0 = 12.20, times 3 =
                     ' 36.60.
-                    DataGridView1.Rows.Item(cont1).Cells(8).Value = Math.Round(calc2 + (calc2 * (ScontoA / 100)) - DataGridView1.Rows.Item(cont1).Cells(7).Value, 2, MidpointRounding.AwayFromZero) * DataGridView1.Rows.Item(cont1).Cells(1).Value
+                    DataGridView1.Rows.Item(cont1).Cells(8).Value = Math.Round(Math.Round(calc2 + (calc2 * (ScontoA / 100)) - DataGridView1.Rows.Item(cont1).Cells(7).Value, 2, MidpointRounding.AwayFromZero) * DataGridView1.Rows.Item(cont1).Cells(1).Value, 2, MidpointRounding.AwayFromZero)
 
                 End If
 
@@ -559,6 +562,9 @@ errHandler:
 
             Dim fileName As String = Application.StartupPath & "\Error.log"
             IO.File.AppendAllText(fileName, (Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute) & " - " & "Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - " & "Descrizione Tecnica: " & Err.Description & vbNewLine)
+            If objConnection.State = ConnectionState.Open Then
+                objConnection.Close()
+            End If
             Exit Sub
         Else
         End If
