@@ -100,9 +100,9 @@ Partial Public Class zModFatturaR
         ' implicitly.
         DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(1).Value * DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(4).Value
         VALOBR = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value
-        ' Int truncates, so a discount below 1 (for example 0,50) takes the branch without a
-        ' discount.
-        If Int(TextBox14.Text) <> 0 Then
+        ' Any non-zero discount, including one below 1 (for example 0,50), takes the discount
+        ' branch.
+        If CDbl(TextBox14.Text) <> 0 Then
             PrezzoRG = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(9).Value
             VALSCO = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value
             qq = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(1).Value
@@ -116,7 +116,7 @@ Partial Public Class zModFatturaR
             DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(8).Value = TOTRIGABENE
         Else
             Double.TryParse(TextBox12.Text, Totriga)
-            Totriga = Math.Round(Totriga, 3, MidpointRounding.AwayFromZero).ToString & drr
+            Totriga = Math.Round(Totriga, 3, MidpointRounding.AwayFromZero)
 
             ' For price 10, rate 22, discount 0 and qty 3, the rounded unit gross is 12.2, so the
             ' total is 36.6.
@@ -155,16 +155,21 @@ Prosegui:
         ' The selected code is passed as a parameter. The first column of the first row goes into
         ' TextBox13.
         myCommand.Parameters.AddWithValue("@ARTIVA", sTEST)
-        myReader = myCommand.ExecuteReader()
-        myReader.Read()
+        Try
+            myReader = myCommand.ExecuteReader()
+            myReader.Read()
 
-        TextBox13.Text = (myReader.Item(0)).ToString()
-        myReader.Close()
+            TextBox13.Text = (myReader.Item(0)).ToString()
+        Finally
+            If myReader IsNot Nothing Then
+                myReader.Close()
+            End If
 
 ChiudiDB:
-        If objConnection.State = ConnectionState.Open Then
-            objConnection.Close()
-        End If
+            If objConnection.State = ConnectionState.Open Then
+                objConnection.Close()
+            End If
+        End Try
     End Sub
 
     Private Sub ComboBox10_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles ComboBox10.KeyPress
