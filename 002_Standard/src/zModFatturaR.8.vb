@@ -191,8 +191,14 @@ Partial Public Class zModFatturaR
         End If
         Exit Sub
 Errore_sql:
-        ' Shows the error number and appends the date, time, error number, Erl line and
-        ' description to Error.log in the startup folder.
+        ' Closes any open reader and the connection, then shows the error number and appends the
+        ' date, time, error number, Erl line and description to Error.log in the startup folder.
+        If MyDReader IsNot Nothing AndAlso Not MyDReader.IsClosed Then
+            MyDReader.Close()
+        End If
+        If objConnection.State = ConnectionState.Open Then
+            objConnection.Close()
+        End If
         MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & _
 "Contattare il Fornitore del Software per segnalare l'errore.")
         IO.File.AppendAllText(Application.StartupPath & "\Error.log", Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - " & "Error Number: " & Err.Number.ToString & " Line:" & Erl() & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
@@ -300,9 +306,9 @@ Errore_sql:
         ' Adds the current line's cells 5, 7 and 8 into cells 0, 2 and 3 of the VAT row picked
         ' above. It also adds cells 7 and 8 into the grand totals in DataGridView3 row 0. Cell 1
         ' of the VAT row is not touched.
-        DataGridView2.Rows(colonna).Cells(0).Value = (DataGridView2.Rows(colonna).Cells(0).Value + DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value) * 1
+        DataGridView2.Rows(colonna).Cells(0).Value = DataGridView2.Rows(colonna).Cells(0).Value + (DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value * 1)
         DataGridView2.Rows(colonna).Cells(2).Value = DataGridView2.Rows(colonna).Cells(2).Value + (DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value * 1)
-        DataGridView2.Rows(colonna).Cells(3).Value = (DataGridView2.Rows(colonna).Cells(3).Value + DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(8).Value) * 1
+        DataGridView2.Rows(colonna).Cells(3).Value = DataGridView2.Rows(colonna).Cells(3).Value + (DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(8).Value * 1)
 
         DataGridView3.Rows(0).Cells(0).Value = DataGridView3.Rows(0).Cells(0).Value + (DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value * 1)
         DataGridView3.Rows(0).Cells(1).Value = DataGridView3.Rows(0).Cells(1).Value + (DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(8).Value * 1)
