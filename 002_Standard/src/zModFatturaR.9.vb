@@ -42,6 +42,10 @@ Partial Public Class zModFatturaR
             VALIVA = FIVA4
         End If
 
+        ' The deduction is converted before any total or cell is changed, so non-numeric text
+        ' jumps to ErrorHandler with the row and totals left as they were.
+        Dim ritenutariga As Double : ritenutariga = 1 * TextBox14.Text
+
         DataGridView2.Rows(COTRI).Cells(0).Value = Math.Round(DataGridView2.Rows(COTRI).Cells(0).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value, 2, MidpointRounding.AwayFromZero)
         DataGridView2.Rows(COTRI).Cells(2).Value = Math.Round(DataGridView2.Rows(COTRI).Cells(2).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value, 2, MidpointRounding.AwayFromZero)
         DataGridView2.Rows(COTRI).Cells(3).Value = Math.Round(DataGridView2.Rows(COTRI).Cells(3).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(8).Value, 2, MidpointRounding.AwayFromZero)
@@ -87,8 +91,8 @@ Partial Public Class zModFatturaR
 
         Dim IMPTOT As Double : IMPTOT = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value
 
-        ' Int truncates, so a deduction of 0,50 takes the no-deduction branch.
-        If Int(TextBox14.Text) <> 0 Then
+        ' Only a deduction of exactly 0 takes the no-deduction branch.
+        If CDbl(TextBox14.Text) <> 0 Then
             IMPTOTQTA = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(9).Value
             IMPTOTQTA2 = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value 'è la ritenuta tnt
             IMPTOTQTA3 = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(1).Value 'è la qta
@@ -127,14 +131,17 @@ ErrorHandler:  ' Error-handling routine.
         Dim xSQLRS = "SELECT CONTENUTO FROM ARTIVA WHERE ARTIVA=@segno"
         Dim acmdCAR As New MySqlCommand(xSQLRS, objConnection)
         acmdCAR.Parameters.AddWithValue("@segno", segno)
-        Dim aRSarti As MySqlDataReader = acmdCAR.ExecuteReader
-        aRSarti.Read()
-        TextBox13.Text = aRSarti.Item(0).ToString
-        aRSarti.Close()
-
-        If objConnection.State = ConnectionState.Open Then
-            objConnection.Close()
-        End If
+        Dim aRSarti As MySqlDataReader = Nothing
+        Try
+            aRSarti = acmdCAR.ExecuteReader
+            aRSarti.Read()
+            TextBox13.Text = aRSarti.Item(0).ToString
+        Finally
+            If aRSarti IsNot Nothing Then aRSarti.Close()
+            If objConnection.State = ConnectionState.Open Then
+                objConnection.Close()
+            End If
+        End Try
 
     End Sub
 
