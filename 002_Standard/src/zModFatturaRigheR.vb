@@ -21,6 +21,10 @@ Partial Public Class zModFatturaR
                     ' must stay ahead of the recalculation.
                     Y = 3
                     IVARiga = FIVA4
+                    ' Price and quantity are read before the totals change, so text that is
+                    ' not a number stops here and leaves the totals as they were.
+                    Dim prezzoriga As Double = DataGridView1.Rows(Righe).Cells(4).Value
+                    Dim quantitariga As Double = DataGridView1.Rows(Righe).Cells(1).Value
                     'IMPONIBILE
                     DataGridView2.Rows(Y).Cells(0).Value = Math.Round(DataGridView2.Rows(Y).Cells(0).Value - DataGridView1.Rows(Righe).Cells(5).Value, 2, MidpointRounding.AwayFromZero)
                     DataGridView2.Rows(Y).Cells(2).Value = Math.Round(DataGridView2.Rows(Y).Cells(2).Value - DataGridView1.Rows(Righe).Cells(7).Value, 2, MidpointRounding.AwayFromZero)
@@ -67,7 +71,7 @@ Partial Public Class zModFatturaR
                         ' With no discount, rounding is applied to the unit gross price before
                         ' multiplying by quantity. For example, price 50 at 22% with quantity 3
                         ' gives 61 * 3 = 183.
-                        DataGridView1.Rows(Righe).Cells(8).Value = Math.Round((DataGridView1.Rows(Righe).Cells(4).Value + ((DataGridView1.Rows(Righe).Cells(4).Value * (DataGridView1.Rows(Righe).Cells(6).Value / 100))) - DataGridView1.Rows(Righe).Cells(7).Value), 2, MidpointRounding.AwayFromZero) * DataGridView1.Rows(Righe).Cells(1).Value
+                        DataGridView1.Rows(Righe).Cells(8).Value = Math.Round(Math.Round((DataGridView1.Rows(Righe).Cells(4).Value + ((DataGridView1.Rows(Righe).Cells(4).Value * (DataGridView1.Rows(Righe).Cells(6).Value / 100))) - DataGridView1.Rows(Righe).Cells(7).Value), 2, MidpointRounding.AwayFromZero) * DataGridView1.Rows(Righe).Cells(1).Value, 2, MidpointRounding.AwayFromZero)
                     End If
                     DataGridView2.Rows(Y).Cells(0).Value = (DataGridView2.Rows(Y).Cells(0).Value + DataGridView1.Rows(Righe).Cells(5).Value) * 1
                     DataGridView2.Rows(Y).Cells(2).Value = DataGridView2.Rows(Y).Cells(2).Value + (DataGridView1.Rows(Righe).Cells(7).Value * 1)
