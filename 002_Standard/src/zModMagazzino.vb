@@ -45,8 +45,8 @@ Public Class zModMagazzino
 
     Private Sub caricadatimagazzino()
         On Error GoTo ErrorHandler
-        ' Each routine opens the connection if needed and closes it at the end. The ErrorHandler
-        ' path does not close it, so this state check lets the next call reuse an open connection.
+        ' Each routine opens the connection if needed and closes it at the end. Not every ErrorHandler
+        ' path closes it, so this state check lets the next call reuse an open connection.
         If objConnection.State = ConnectionState.Closed Then
             objConnection.Open()
         End If
@@ -104,6 +104,9 @@ ErrorHandler:
         If Not Err.Number = 0 Then
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             File.AppendAllText(Application.StartupPath & "\Error.log", DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
+        End If
+        If objConnection.State = ConnectionState.Open Then
+            objConnection.Close()
         End If
         Exit Sub
 
@@ -167,6 +170,9 @@ ErrorHandler:
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             File.AppendAllText(Application.StartupPath & "\Error.log", DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
         End If
+        If objConnection.State = ConnectionState.Open Then
+            objConnection.Close()
+        End If
         Exit Sub
     End Sub
 
@@ -214,6 +220,20 @@ ErrorHandler:
             Call riempicombomagazzini()
             ' Clears the combo text after the reload.
             ComboBox1.Text = ""
+            TextBox1.Enabled = False
+            TextBox2.Enabled = False
+            TextBox3.Enabled = False
+            TextBox4.Enabled = False
+            TextBox5.Enabled = False
+            TextBox6.Enabled = False
+            TextBox7.Enabled = False
+            TextBox8.Enabled = False
+            TextBox9.Enabled = False
+            TextBox10.Enabled = False
+            TextBox11.Enabled = False
+            TextBox12.Enabled = False
+            Button1.Enabled = False
+            Button2.Enabled = False
         End If
 
         Exit Sub
