@@ -214,7 +214,7 @@ errHand:
         appoCoan = ((TextBox12.Text * 1) * TextBox10.Text)
         ' Button5 is enabled only when all six fields are filled and TextBox14 is not greater than
         ' TextBox12 times TextBox10.
-        If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And appoImp <= appoCoan Then
+        If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And IsNumeric(TextBox14.Text) And ComboBox2.Text <> "" And ComboBox3.Text <> "" And appoImp <= appoCoan Then
             Button5.Enabled = True
         Else
             Button5.Enabled = False
