@@ -206,7 +206,7 @@ Partial Public Class zModPreventivo
             PrezzoNetto = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value
 
             'totaleR(8)
-            If Int(TextBox14.Text) <> 0 Then
+            If CDbl(TextBox14.Text) <> 0 Then
                 ' From here QUANTITA, PRLISTINO and RI hold price, quantity and rate. RI is no
                 ' longer the row index; the totals above have already used it.
                 QUANTITA = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(9).Value 'PREZZO CON IVA(COLONNA9)
@@ -226,7 +226,7 @@ Partial Public Class zModPreventivo
                 'SCORPORAZIONE
 
                 'sistemacela numerica con i decimali dell'arrotondamento a 3 dell'IVA
-                PRLISTINO = (Math.Round(PRLISTINO, 3, MidpointRounding.AwayFromZero).ToString) & (AggIva)
+                PRLISTINO = Math.Round(PRLISTINO, 3, MidpointRounding.AwayFromZero)
 
                 ' Here the discount is taken off per unit before multiplying by quantity. The
                 ' per-unit amount is rounded to 2 decimals first. For example, price 10, rate 22,
@@ -276,13 +276,16 @@ Partial Public Class zModPreventivo
         objDR = objCmd.ExecuteReader
         ' If no row matches, Read returns False and Item(0) throws. This method does not catch
         ' that.
-        objDR.Read()
-        TextBox13.Text = objDR.Item(0).ToString
-        objDR.Close()
-        '----------------------------------------------------------------------------
-        If objConnection.State = ConnectionState.Open Then
-            objConnection.Close()
-        End If
+        Try
+            objDR.Read()
+            TextBox13.Text = objDR.Item(0).ToString
+        Finally
+            objDR.Close()
+            '----------------------------------------------------------------------------
+            If objConnection.State = ConnectionState.Open Then
+                objConnection.Close()
+            End If
+        End Try
     End Sub
 
 End Class
