@@ -85,8 +85,8 @@ Partial Public Class zModPreventivo
         DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(1).Value * DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(4).Value
         Dim VARTOTALE As Double
         VARTOTALE = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value
-        ' Only the integer part is tested, so a discount below 1 takes the Else branch.
-        If Int(TextBox14.Text) <> 0 Then
+        ' Any nonzero discount takes this branch; only a zero discount takes the Else branch.
+        If CDbl(TextBox14.Text) <> 0 Then
             Dim VARPREZZOARCHI As Double
             Dim VARSCONTO3 As Double
             Dim VARQUANTITA1 As Double
@@ -135,10 +135,12 @@ errore:
         RicArtiva = New MySqlCommand(QUERYARTIVA, objConnection)
         RicArtiva.Parameters.AddWithValue("@ARTIVA", ComboBox6.Text)
         dataRicArtiva = RicArtiva.ExecuteReader()
-        dataRicArtiva.Read()
-        TextBox13.Text = dataRicArtiva(0).ToString()
-        dataRicArtiva.Close()
-        If (objConnection.State = ConnectionState.Open) Then objConnection.Close()
+        Try
+            If dataRicArtiva.Read() Then TextBox13.Text = dataRicArtiva(0).ToString()
+        Finally
+            dataRicArtiva.Close()
+            If (objConnection.State = ConnectionState.Open) Then objConnection.Close()
+        End Try
     End Sub
 
 End Class
