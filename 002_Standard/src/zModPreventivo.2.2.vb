@@ -202,8 +202,8 @@ errHandler:
         Dim MyDataReaderintestazione As MySqlDataReader
         Dim MyDataReaderIDprev As MySqlDataReader
         Dim IDproposta As Integer
-        ' This uses objConnectionbis, not objConnection, and closes it only when every step
-        ' succeeds.
+        ' This uses objConnectionbis, not objConnection, and closes it at the end or in the
+        ' error handler.
         If objConnectionbis.State = ConnectionState.Closed Then
             objConnectionbis.Open()
         End If
@@ -286,6 +286,12 @@ errHandler:
             MsgBox(Errore)
             File.AppendAllText(Application.StartupPath + "\Error.log", Date.Now.Day.ToString + "/" + Date.Now.Month.ToString + "/" + Date.Now.Year.ToString + " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description + vbCrLf)
 
+            If MyDataReaderIDprev IsNot Nothing AndAlso Not MyDataReaderIDprev.IsClosed Then
+                MyDataReaderIDprev.Close()
+            End If
+            If objConnectionbis.State = ConnectionState.Open Then
+                objConnectionbis.Close()
+            End If
         End If
 
     End Sub
