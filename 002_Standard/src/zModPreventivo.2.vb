@@ -104,6 +104,8 @@ Error_Handler:
         ' The normal path also reaches this label. Err.Number is 0 then, so nothing is shown or
         ' logged.
         If Err.Number <> 0 Then
+            If rdNum IsNot Nothing AndAlso Not rdNum.IsClosed Then rdNum.Close()
+            If objConnectionbis.State = ConnectionState.Open Then objConnectionbis.Close()
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             IO.File.AppendAllText(Application.StartupPath & "\Error.log", "" & Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - " & "Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
         Else
@@ -122,6 +124,7 @@ Error_Handler:
             NumPagine = Int(1 + (((Me.DataGridView1.Rows.Count)) / 20 - 0.01))
         End If
 
+        If PrintPreviewDialog1 IsNot Nothing Then PrintPreviewDialog1.Dispose()
         PrintPreviewDialog1 = New PrintPreviewDialog
         PrintPreviewDialog1.Document = Me.PrintDocument1
         ' With no name set, the document keeps its current printer.
