@@ -76,6 +76,8 @@ gestione:
         ' The success path also reaches this label. Err.Number is zero then, so the message and
         ' the log entry appear only after a jump from On Error.
         If Err.Number <> 0 Then
+            If Not objReader Is Nothing AndAlso Not objReader.IsClosed Then objReader.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             System.IO.File.AppendAllText(Application.StartupPath & "\Error.log", DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
         End If
@@ -124,6 +126,8 @@ gestione:
         ' As in riempiMisura, a normal run reaches this label with Err.Number zero, so nothing is
         ' shown or logged.
         If Err.Number <> 0 Then
+            If Not objReader Is Nothing AndAlso Not objReader.IsClosed Then objReader.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             System.IO.File.AppendAllText(Application.StartupPath & "\Error.log", DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
         End If
@@ -371,12 +375,12 @@ gestione:
             defaultriga = 3
             importo = FIVA4
         End If
-        DataGridView2.Rows(defaultriga).Cells(0).Value = (DataGridView2.Rows(defaultriga).Cells(0).Value + DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(5).Value) * 1
+        DataGridView2.Rows(defaultriga).Cells(0).Value = (DataGridView2.Rows(defaultriga).Cells(0).Value * 1) + (DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(5).Value * 1)
         ' Multiplying the line's cell by 1 turns its text into a number first, so + adds to the
         ' running total instead of joining two strings. The text is read under the current
         ' culture, so comma decimals need a culture that uses the comma.
         DataGridView2.Rows(defaultriga).Cells(2).Value = DataGridView2.Rows(defaultriga).Cells(2).Value + (DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value * 1)
-        DataGridView2.Rows(defaultriga).Cells(3).Value = (DataGridView2.Rows(defaultriga).Cells(3).Value + DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(8).Value) * 1
+        DataGridView2.Rows(defaultriga).Cells(3).Value = (DataGridView2.Rows(defaultriga).Cells(3).Value * 1) + (DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(8).Value * 1)
         ' The overall total gets the same cells 7 and 8 that were added to the tax-rate row.
         DataGridView3.Rows(0).Cells(0).Value = DataGridView3.Rows(0).Cells(0).Value + (DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value * 1)
         DataGridView3.Rows(0).Cells(1).Value = DataGridView3.Rows(0).Cells(1).Value + (DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(8).Value * 1)
