@@ -73,8 +73,8 @@ Partial Public Class zModPreventivo
         'Calcolo tot riga e tot riga +iva  
         DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(5).Value = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(1).Value * DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(4).Value
         ss = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(5).Value - DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value
-        ' Int floors, so a discount below 1, such as 0,50, takes the Else branch.
-        If Int(TextBox14.Text) <> 0 Then
+        ' Any discount other than zero, 0,50 included, takes the first branch.
+        If CDbl(TextBox14.Text) <> 0 Then
             Prezzo_Non_Scontato = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(9).Value
             Prezzo_Tot_Non_Scontato = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value
             Quantita = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(1).Value
@@ -98,7 +98,7 @@ Partial Public Class zModPreventivo
 
             'ARROTONDATO -14-
             decimali = Math.Round(t1, 3, MidpointRounding.AwayFromZero)
-            t1 = decimali.ToString & Stringafinale
+            t1 = decimali
 
 
             ''ARROTONDATO -14- , INSERITA RIGA TRANSFER
@@ -228,6 +228,12 @@ Errore:
     End Sub
     Private Sub controlloartiva()
         'Se una riga ha IVA 0 (esente) mostra i campi per l'esenzione
+        ARTIVA = 0
+        ComboBox6.Enabled = True
+        ComboBox6.Visible = False
+        TextBox13.Visible = False
+        Label17.Visible = False
+        Label18.Visible = False
         For IndiceRiga = 0 To DataGridView1.RowCount - 1
             If DataGridView1.Rows(IndiceRiga).Cells(6).Value = "0" Then
                 ARTIVA = 1
