@@ -135,6 +135,10 @@ Err_routine:
         ' Day, month, hour and minute are not zero-padded, so 9:07 is written as 9:7.
         File.AppendAllText(path, DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbNewLine)
 
+        If Reader IsNot Nothing AndAlso Not Reader.IsClosed Then Reader.Close()
+        If Reader2 IsNot Nothing AndAlso Not Reader2.IsClosed Then Reader2.Close()
+        If objConnection IsNot Nothing AndAlso objConnection.State = ConnectionState.Open Then objConnection.Close()
+
 
     End Sub
 
@@ -195,6 +199,10 @@ Err_routine:
 
 
         File.AppendAllText(path, DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbNewLine)
+
+        If Reader IsNot Nothing AndAlso Not Reader.IsClosed Then Reader.Close()
+        If Reader2 IsNot Nothing AndAlso Not Reader2.IsClosed Then Reader2.Close()
+        If objConnection IsNot Nothing AndAlso objConnection.State = ConnectionState.Open Then objConnection.Close()
 
 
 
@@ -389,7 +397,7 @@ Err_routine:
         On Error Resume Next
         PRZVEN = CDbl(TextBox14.Text) * 1
         NEWIMPXING = CDbl(TextBox12.Text) * 1 * CDbl(TextBox10.Text)
-        If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And PRZVEN <= NEWIMPXING Then
+        If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And IsNumeric(TextBox14.Text) And ComboBox2.Text <> "" And ComboBox3.Text <> "" And PRZVEN <= NEWIMPXING Then
             Button5.Enabled = True
         Else
             Button5.Enabled = False
@@ -419,11 +427,10 @@ Err_routine:
         Dim NEWIMPXING As Double
         'che è costo ingrosso * per il numero in UM * le quantità in espositori + numero spedizioni * costi spedizione come ulteriore costo ve
         On Error Resume Next
-        ' Here the limit is TextBox12 alone, with no quantity factor. With TextBox12 "2,50" and
-        ' TextBox10 "4", a price of "9,00" disables Button5 from this handler, yet enables it from
-        ' the TextChanged handlers.
+        ' Here the limit is TextBox12 × TextBox10, as in the TextChanged handlers. With TextBox12
+        ' "2,50" and TextBox10 "4", a price of "9,00" enables Button5 from this handler as well.
         PRZVEN = CDbl(TextBox14.Text)
-        NEWIMPXING = CDbl(TextBox12.Text)
+        NEWIMPXING = CDbl(TextBox12.Text) * 1 * CDbl(TextBox10.Text)
         If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And PRZVEN <= NEWIMPXING Then
             Button5.Enabled = True
         Else
