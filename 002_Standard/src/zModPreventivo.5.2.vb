@@ -46,6 +46,10 @@ Partial Public Class zModPreventivo
 ' Shows the error and appends one line to Error.log in the startup folder. Erl gives 0 unless the
 ' source lines carry line numbers. Minutes are not padded, so seven past nine is written "9:7".
 flag:
+        If Not datareader2 Is Nothing AndAlso Not datareader2.IsClosed Then datareader2.Close()
+        If objConnection.State = ConnectionState.Open Then
+            objConnection.Close()
+        End If
         If Err.Number <> 0 Then
             MsgBox("Unexpected error" & Err.Number.ToString() & " in Form " & Me.Name.ToString() & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
 
@@ -56,7 +60,7 @@ flag:
     End Sub
 
     ''' <summary>
-    ''' emettifattura has no On Error, so an exception leaves this handler before the confirmation
+    ''' emettifattura reports its own errors through On Error, then the confirmation
     ''' is shown.
     ''' </summary>
     Private Sub Button6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button6.Click
@@ -72,6 +76,7 @@ flag:
     ''' place.
     ''' </summary>
     Private Sub emettifattura()
+        On Error GoTo flag
         Dim anno As Integer
         Dim sqlCommand0 As MySqlCommand
 
@@ -480,7 +485,13 @@ flag:
             objConnection.Close()
         End If
 
-        ' With no On Error statement in this method, exceptions leave it before reaching this
+flag:
+        If Not datareader2id Is Nothing AndAlso Not datareader2id.IsClosed Then datareader2id.Close()
+        If objConnection.State = ConnectionState.Open Then
+            objConnection.Close()
+        End If
+
+        ' Errors raised in this method jump to flag and are reported by this
         ' check.
         If Err.Number <> 0 Then
             MsgBox("Unexpected error" & Err.Number.ToString() & " in Form " & Me.Name.ToString() & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
@@ -503,9 +514,9 @@ flag:
         End If
     End Sub
     Private Sub TextBox15_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBox15.MouseClick
-        ' Clicking any of TextBox15 to 17 clears TextBox12, and only when it holds exactly "0,00".
-        If TextBox12.Text = "0,00" Then
-            TextBox12.Text = ""
+        ' Clicking any of TextBox15 to 17 clears the clicked field, and only when it holds exactly "0,00".
+        If TextBox15.Text = "0,00" Then
+            TextBox15.Text = ""
         End If
     End Sub
     Private Sub TextBox16_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox16.KeyPress
@@ -514,8 +525,8 @@ flag:
         End If
     End Sub
     Private Sub TextBox16_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBox16.MouseClick
-        If TextBox12.Text = "0,00" Then
-            TextBox12.Text = ""
+        If TextBox16.Text = "0,00" Then
+            TextBox16.Text = ""
         End If
     End Sub
     Private Sub TextBox17_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox17.KeyPress
@@ -524,8 +535,8 @@ flag:
         End If
     End Sub
     Private Sub TextBox17_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBox17.MouseClick
-        If TextBox12.Text = "0,00" Then
-            TextBox12.Text = ""
+        If TextBox17.Text = "0,00" Then
+            TextBox17.Text = ""
         End If
     End Sub
 
