@@ -71,7 +71,7 @@ err_aggiornatotali:
         DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(1).Value = TextBox10.Text
         DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(2).Value = ComboBox5.Text
         DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(3).Value = TextBox11.Text
-        Double.TryParse(TextBox12.Text, importo)
+        If Not Double.TryParse(TextBox12.Text, importo) Then MsgBox("Prezzo non valido: la riga viene inserita con importo zero.")
         DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(4).Value = Math.Round(importo, 2, MidpointRounding.AwayFromZero).ToString & dopocifra
         'Importo non IVATO ROUND 3
         DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(9).Value = Math.Round(importo, 3, MidpointRounding.AwayFromZero).ToString & dopocifra
@@ -93,8 +93,8 @@ err_aggiornatotali:
         ' Late binding multiplies the two strings as numbers, so "2" * "12,50" gives 25.
         DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(5).Value = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(1).Value * DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(4).Value
         Dim imponibile As Double = CType(DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(5).Value - DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value, Double) 'Imponibile tutto l'articolo con IVA
-        ' Int floors the TextBox14 value, so "0,50" takes the second branch and "1,50" the first.
-        If Int((TextBox14.Text)) <> 0 Then
+        ' Any discount other than zero, "0,50" included, takes the first branch.
+        If CDbl(TextBox14.Text) <> 0 Then
             'PRIMA RIGA CON quantità espresse con numeri interi
             Dim imponibile_unitario As Double = CType(DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(9).Value, Double)
             Dim quantita As Double = CType(DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value, Double)
@@ -109,13 +109,13 @@ err_aggiornatotali:
             Dim importoivato = Math.Round(((imponibile_unitario + ((imponibile_unitario - (quantita / prezzo_unitario)) * iva / 100)) * prezzo_unitario) - quantita, 2, MidpointRounding.AwayFromZero)
             DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(8).Value = importoivato
         Else
-            ' This branch is used when the integer part of TextBox14 is 0. Here cell 7 is taken
-            ' off each unit before multiplying by cell 1. For example, price 10, rate 22, cell 7
-            ' 0,5 and cell 1 2 give (10 + 2,2 - 0,5) * 2 = 23,4.
+            ' This branch is used when TextBox14 is 0. Here cell 7 is taken off each unit before
+            ' multiplying by cell 1. For example, price 10, rate 22 and cell 1 2 give
+            ' (10 + 2,2 - 0) * 2 = 24,4.
             Double.TryParse(TextBox12.Text, importo)
             Dim importounit As Double = Math.Round(importo, 3, MidpointRounding.AwayFromZero)
             ' At this point dopocifra comes from the TextBox14 check, not from the price.
-            importounat = importounit.ToString & dopocifra
+            importounat = importounit
             'SECONDA RIGA CON quantità espresse con numeri decimali
             DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(8).Value = Math.Round(Math.Round((importounat + (DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(9).Value * (DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(6).Value / 100)) - DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value), 2, MidpointRounding.AwayFromZero) * DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(1).Value, 2, MidpointRounding.AwayFromZero)
         End If
@@ -233,12 +233,20 @@ err_DataGridView1_MouseDown:
 
     ''' <summary>
     ''' The loop stops at the first exempt row (rate "0") and leaves the exempt controls shown;
-    ''' otherwise the last row leaves them hidden. With no rows the loop never runs and the previous
-    ''' state stays.
+    ''' otherwise the last row leaves them hidden. With no rows the controls are set to the
+    ''' non-exempt state.
     ''' </summary>
     Private Sub controlloartiva()
         'Questa sub controlla se c'è una riga inserita IVA ART TOTALMENTE ESENTE'
         Dim i As Integer = 0
+        If DataGridView1.RowCount = 0 Then
+            ARTIVA = 0
+            ComboBox6.Enabled = True
+            ComboBox6.Visible = False
+            TextBox13.Visible = False
+            Label17.Visible = False
+            Label18.Visible = False
+        End If
         For i = 0 To DataGridView1.RowCount - 1
             If DataGridView1.Rows(i).Cells(6).Value = "0" Then
                 ARTIVA = 1
@@ -345,6 +353,8 @@ err_DataGridView1_MouseDown:
         End If
 err_ComboBox5_SelectedIndexChanged:
         If Err.Number <> 0 Then
+            If myReader IsNot Nothing AndAlso Not myReader.IsClosed Then myReader.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             IO.File.AppendAllText(Application.StartupPath & "\Error.log", Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
         Else
