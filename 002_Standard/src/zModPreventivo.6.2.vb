@@ -170,10 +170,11 @@ etichetta:
 
     Private Sub RiempicomboIVA(ByVal IDF As Integer)
         If objConnection.State = ConnectionState.Closed Then objConnection.Open() 'apre connesione
+        Dim dr As MySqlDataReader = Nothing
         Try
             Dim sql = "SELECT iva1,iva2,iva3,iva4 FROM IvaPreventivi WHERE IDfattura=" & IDF & ""
             Dim cm As New MySqlCommand(sql, objConnection)
-            Dim dr As MySqlDataReader = cm.ExecuteReader
+            dr = cm.ExecuteReader
             dr.Read()
             ' DataGridView2 must already hold at least four rows; the rates go into column 1 in
             ' the order iva1 to iva4.
@@ -185,6 +186,7 @@ etichetta:
             Call riempiiva(dr.Item(0), dr.Item(1), dr.Item(2), dr.Item(3))
             dr.Close()
         Catch ex As Exception
+            If dr IsNot Nothing AndAlso Not dr.IsClosed Then dr.Close()
             Me.DataGridView2.Rows().Item(0).Cells(1).Value = FIVA1 & "%"
             Me.DataGridView2.Rows().Item(1).Cells(1).Value = FIVA2 & "%"
             Me.DataGridView2.Rows().Item(2).Cells(1).Value = FIVA3 & "%"
