@@ -241,6 +241,12 @@ Partial Public Class zModPreventivo
 ' Also reached when nothing failed. Err.Number is then 0 and nothing is shown or logged.
 Err_Executed:
         If Err.Number <> 0 Then
+            For Each r As MySqlDataReader In New MySqlDataReader() {objReader6, objReader5, objReader4, objReader3, objReader2, objReader1, objReader}
+                If r IsNot Nothing AndAlso Not r.IsClosed Then r.Close()
+            Next
+            If objConnection.State = ConnectionState.Open Then
+                objConnection.Close()
+            End If
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & Chr(13) & Chr(10) & _
                 "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim filedocumenti As String = Application.StartupPath & "\Error.log"
