@@ -135,12 +135,12 @@ errhand:
         If objConnection.State = ConnectionState.Closed Then
             objConnection.Open()
         End If
+        Dim Reader As MySqlDataReader = Nothing
         Try
             Dim Sqlx As Object
             ' IDF is an Integer, so only digits are concatenated into the SQL.
             Sqlx = "SELECT iva1,iva2,iva3,iva4 FROM IvaPreventivi WHERE IDfattura=" & IDF & ""
             Dim objcmd As New MySqlCommand(Sqlx, objConnection)
-            Dim Reader As MySqlDataReader
             Reader = objcmd.ExecuteReader
             Reader.Read()
             DataGridView2.Rows(0).Cells(1).Value = Reader(0) & "%"
@@ -151,6 +151,9 @@ errhand:
             Reader.Close()
 
         Catch ex As Exception
+            If Reader IsNot Nothing AndAlso Not Reader.IsClosed Then
+                Reader.Close()
+            End If
             DataGridView2.Rows(0).Cells(1).Value = CStr(FIVA1) & "%"
             DataGridView2.Rows(1).Cells(1).Value = CStr(FIVA2) & "%"
             DataGridView2.Rows(2).Cells(1).Value = CStr(FIVA3) & "%"
@@ -399,6 +402,9 @@ errhand:
         'FINE IMPORTAZIONE EP
 errhand:
         If Err.Number <> 0 Then
+            If objConnection.State = ConnectionState.Open Then
+                objConnection.Close()
+            End If
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim logFileName As String = Application.StartupPath & "\Error.log"
             File.AppendAllText(logFileName, DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
