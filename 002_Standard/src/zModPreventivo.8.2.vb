@@ -89,9 +89,8 @@ Partial Public Class zModPreventivo
                 DataGridView1.Rows(i).Cells(7).Value = reader2(7)
 
                 Netto = (reader2(4) * reader2(5) - reader2(7)) + (reader2(4) * reader2(5) - reader2(7)) * reader2(6)
-                ' Int drops the fraction, so a discount below 1 (for example 0,50) takes the Else
-                ' branch.
-                If Int(DataGridView1.Rows(i).Cells(7).Value) <> 0 Then
+                ' Any discount other than 0, one below 1 included, takes this branch.
+                If DataGridView1.Rows(i).Cells(7).Value <> 0 Then
 
                     ScontoPrezzoUnit = ScontoParticolare
                     ScontoParticolare = Math.Round(((ScontoPrezzoUnit * DataGridView1.Rows(i).Cells(7).Value) / DataGridView1.Rows(i).Cells(1).Value), 2, MidpointRounding.AwayFromZero)
@@ -172,6 +171,9 @@ Partial Public Class zModPreventivo
         End If
         Exit Sub
 Errorfo:
+        If reader IsNot Nothing AndAlso Not reader.IsClosed Then reader.Close()
+        If reader1 IsNot Nothing AndAlso Not reader1.IsClosed Then reader1.Close()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
         If Err.Number Then
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim pippo As String = Application.StartupPath & "\Error.log"
@@ -369,6 +371,9 @@ Errorfo:
         End If
         Exit Sub
 errordati:
+        If reader IsNot Nothing AndAlso Not reader.IsClosed Then reader.Close()
+        If reader1 IsNot Nothing AndAlso Not reader1.IsClosed Then reader1.Close()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
         If Err.Number Then
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim pippo As String = Application.StartupPath & "\Error.log"
@@ -461,8 +466,9 @@ errordati:
     ''' 29 for February in every year, and 31 otherwise.
     ''' </summary>
     Private Sub TextBox1_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox1.TextChanged
-        ' The month text is converted to a number for the comparison, so a non-numeric month
-        ' raises an error.
+        ' The month text is converted to a number for the comparison, so the cap is applied only
+        ' when both the month and the day are numeric.
+        If IsNumeric(ComboBox9.Text) AndAlso IsNumeric(TextBox1.Text) Then
         If (ComboBox9.Text = 11 Or ComboBox9.Text = 9 Or ComboBox9.Text = 4 Or ComboBox9.Text = 6) And TextBox1.Text <> "" Then
             If TextBox1.Text > 30 Then
                 ' Setting Text raises TextChanged again. On that pass the value is already within
@@ -481,6 +487,7 @@ errordati:
                     End If
                 End If
             End If
+        End If
         End If
         ' The rows are recalculated only for a numeric day.
         If TextBox1.Text <> "" And IsNumeric(TextBox1.Text) Then
