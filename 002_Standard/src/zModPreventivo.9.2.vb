@@ -34,9 +34,8 @@ Partial Public Class zModPreventivo
             If DataGridView1.RowCount > 0 Then
                 For INDICE = 0 To DataGridView1.RowCount - 1
                     ' The text in cell 6 is turned into a number for both comparisons, so a whole
-                    ' rate from 10 to 19 matches. An empty cell throws, which ends the whole pass
-                    ' in Catch.
-                    If DataGridView1.Rows(INDICE).Cells(6).Value.ToString > 9 And DataGridView1.Rows(INDICE).Cells(6).Value.ToString < 20 Then
+                    ' rate from 10 to 19 matches. A row with an empty cell is skipped.
+                    If Convert.ToString(DataGridView1.Rows(INDICE).Cells(6).Value) <> "" AndAlso (DataGridView1.Rows(INDICE).Cells(6).Value.ToString > 9 And DataGridView1.Rows(INDICE).Cells(6).Value.ToString < 20) Then
                         ''''''''''''''''''''''''''''''
                         W = 0
                         ' Only summary row 2 of DataGridView2 is adjusted, whatever the line's old
