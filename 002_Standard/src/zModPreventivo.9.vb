@@ -33,6 +33,7 @@ Partial Class zModPreventivo
                     ROW2 = 0
                     ROW2 = 2 ' - Cassetto 0 - Tabaccheria 2
                     IVAX = FIVA3
+                    TOT2 = DataGridView1.Rows(I).Cells(4).Value
                     ' The line's old amounts are taken out of the totals before it is recalculated
                     ' and added back below; without this they would be counted twice.
                     DataGridView2.Rows(ROW2).Cells(0).Value = Math.Round(DataGridView2.Rows(ROW2).Cells(0).Value - DataGridView1.Rows(I).Cells(5).Value, 2, MidpointRounding.AwayFromZero)
