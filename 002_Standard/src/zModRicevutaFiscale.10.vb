@@ -191,10 +191,10 @@ ErrorHandler:
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
 
 
-        ' VB's And binds tighter than Or, so Button6 is enabled when Button3 is enabled with
-        ' ComboBox4 filled, or when TextBox20 alone is filled, or when TextBox21 and TextBox19 are
-        ' both filled.
-        If Button3.Enabled = True And ComboBox4.Text <> "" Or TextBox20.Text <> "" Or TextBox21.Text <> "" And TextBox19.Text <> "" Then
+        ' VB's And binds tighter than Or, so Button6 is enabled when ComboBox4 is filled and
+        ' Button3 is enabled, or TextBox20 alone is filled, or TextBox21 and TextBox19 are both
+        ' filled.
+        If Button3.Enabled = True And ComboBox4.Text <> "" Or (TextBox20.Text <> "" Or TextBox21.Text <> "" And TextBox19.Text <> "") And ComboBox4.Text <> "" Then
             Button6.Enabled = True
         Else
             Button6.Enabled = False
@@ -206,14 +206,14 @@ ErrorHandler:
         sistemadecimaliMOD()
         Button2.Visible = False
         ' From here on, an error skips to the next statement. An empty or non-numeric TextBox14
-        ' leaves decrigasoldiACCONTO at 0, and the empty-field checks below still keep Button5
+        ' leaves decrigasoldiACCONTO at 0, and the field checks below still keep Button5
         ' disabled.
         On Error Resume Next
         Dim decrigasoldiACCONTO As Double = TextBox14.Text * 1
         ' TextBox12 = 50 and TextBox10 = 2 give a limit of 100. Button5 is enabled only if
         ' TextBox14 is at most 100 and all six fields are filled.
         Dim MaxaccontoBASEIVA As Double = TextBox12.Text * 1 * TextBox10.Text
-        If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And decrigasoldiACCONTO <= MaxaccontoBASEIVA Then
+        If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And IsNumeric(TextBox14.Text) And ComboBox2.Text <> "" And ComboBox3.Text <> "" And decrigasoldiACCONTO <= MaxaccontoBASEIVA Then
             Button5.Enabled = True
         Else
             Button5.Enabled = False
