@@ -258,9 +258,9 @@ errorHandler:
         End Select
 
         ' With no current row this line fails and control goes to the handler.
-        DataGridView2.Rows(id).Cells(0).Value = (DataGridView2.Rows(id).Cells(0).Value + DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value) * 1
+        DataGridView2.Rows(id).Cells(0).Value = (DataGridView2.Rows(id).Cells(0).Value * 1 + DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value * 1)
         DataGridView2.Rows(id).Cells(2).Value = (DataGridView2.Rows(id).Cells(2).Value + (DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value) * 1)
-        DataGridView2.Rows(id).Cells(3).Value = (DataGridView2.Rows(id).Cells(3).Value + DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(8).Value) * 1
+        DataGridView2.Rows(id).Cells(3).Value = (DataGridView2.Rows(id).Cells(3).Value * 1 + DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(8).Value * 1)
         DataGridView3.Rows(0).Cells(0).Value = DataGridView3.Rows(0).Cells(0).Value + (DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value) * 1
         DataGridView3.Rows(0).Cells(1).Value = DataGridView3.Rows(0).Cells(1).Value + (DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(8).Value) * 1
         If Err.Number Then
