@@ -97,9 +97,8 @@ Partial Public Class zModRicevutaFiscale
 
         PREMEDIO = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value
 
-        ' Only the integer part of the discount is tested, so a discount of 0,50 takes the other
-        ' branch.
-        If Int(TextBox14.Text) <> 0 Then
+        ' Any nonzero discount, including one below 1 such as 0,50, takes this branch.
+        If CDbl(TextBox14.Text) <> 0 Then
             PREMEDIOESC = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(9).Value
             TPREZZO = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value
             perco = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(1).Value
@@ -115,7 +114,7 @@ Partial Public Class zModRicevutaFiscale
             DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(8).Value = ivaTotale
         Else
             Double.TryParse(TextBox12.Text, paga)
-            paga = Math.Round(paga, 3, MidpointRounding.AwayFromZero).ToString & centesimi
+            paga = Math.Round(paga, 3, MidpointRounding.AwayFromZero)
             ' Unit price plus VAT on cell 9, minus the discount, is rounded and then multiplied by
             ' the quantity. For 10 at 22% with no discount and quantity 2: 12.20 × 2 = 24.40.
             DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(8).Value = Math.Round(Math.Round((paga + (DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(9).Value * (DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(6).Value / 100))) - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value, 2, MidpointRounding.AwayFromZero) * DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(1).Value, 2, MidpointRounding.AwayFromZero)
