@@ -233,8 +233,8 @@ Partial Public Class zModRicevutaFiscale
 
         totaleriga = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value
 
-        ' Int truncates, so a discount below 1 follows the no-discount branch.
-        If Int(TextBox14.Text) <> 0 Then
+        ' Any nonzero discount, including one below 1, follows the discount branch.
+        If 1 * TextBox14.Text <> 0 Then
 
             check = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(9).Value
             massimosconto = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value
@@ -253,7 +253,7 @@ Partial Public Class zModRicevutaFiscale
             DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(8).Value = stringatas
         Else
             Double.TryParse(TextBox12.Text, P)
-            P = Math.Round(P, 3, MidpointRounding.AwayFromZero).ToString & CD6
+            P = Math.Round(P, 3, MidpointRounding.AwayFromZero)
             ' Without a discount, the amount is round(price + VAT on the 3-decimal price −
             ' discount) × qty. For example, 10 at 22% with qty 3 gives 12.20 × 3 = 36.60.
             DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(8).Value = Math.Round(Math.Round(P + DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(9).Value * (DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(6).Value / 100) - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value, 2, MidpointRounding.AwayFromZero) * DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(1).Value, 2, MidpointRounding.AwayFromZero)
