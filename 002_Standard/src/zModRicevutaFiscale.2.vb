@@ -119,6 +119,10 @@ Exception:
         ' Err.Number is 0 when a successful run falls through to this label, so only real errors
         ' are reported and logged.
         If Err.Number <> 0 Then
+            If objreaderAnagrafica IsNot Nothing AndAlso Not objreaderAnagrafica.IsClosed Then objreaderAnagrafica.Close()
+            If objreader2 IsNot Nothing AndAlso Not objreader2.IsClosed Then objreader2.Close()
+            If objreader3 IsNot Nothing AndAlso Not objreader3.IsClosed Then objreader3.Close()
+            If objConnectionbis.State = ConnectionState.Open Then objConnectionbis.Close()
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString + vbNewLine + "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim filename As String = Application.StartupPath & "\Error.log"
             System.IO.File.AppendAllText(filename, "" & DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString + " - Descrizione Tecnica: " & Err.Description + vbNewLine)
