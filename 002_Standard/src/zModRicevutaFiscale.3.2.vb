@@ -106,6 +106,9 @@ Partial Public Class zModRicevutaFiscale
 ' Any runtime error in this routine ends up here. It shows a message and appends one line to
 ' Error.log in the application folder.
 errHandler:
+        If dataReader IsNot Nothing AndAlso Not dataReader.IsClosed Then dataReader.Close()
+        If dataReader2 IsNot Nothing AndAlso Not dataReader2.IsClosed Then dataReader2.Close()
+        If objConnectionbis.State = ConnectionState.Open Then objConnectionbis.Close()
         If Err.Number <> 0 Then
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim sFile As String = System.Windows.Forms.Application.StartupPath & "\" & "Error.log"
@@ -384,7 +387,7 @@ errHandler:
     Private Sub Button5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button5.Click
         ' And binds tighter than Or. The second group is therefore TextBox20 filled, or both
         ' TextBox21 and TextBox19 filled.
-        If (Button3.Enabled And ComboBox4.Text <> "") Or (TextBox20.Text <> "" Or TextBox21.Text <> "" And TextBox19.Text <> "") Then
+        If (Button3.Enabled And ComboBox4.Text <> "") Or ((TextBox20.Text <> "" Or TextBox21.Text <> "" And TextBox19.Text <> "") And ComboBox4.Text <> "") Then
             Button6.Enabled = True
         Else
             Button6.Enabled = False
