@@ -250,9 +250,9 @@ Partial Public Class zModRicevutaFiscale
             '-------------------------------------------------------
             DataGridView1.Rows(DataGridView1.Rows.Count() - 1).Cells(5).Value = DataGridView1.Rows(DataGridView1.Rows.Count() - 1).Cells(1).Value * DataGridView1.Rows(DataGridView1.Rows.Count() - 1).Cells(4).Value
             prezzobase = DataGridView1.Rows(DataGridView1.Rows.Count() - 1).Cells(5).Value - DataGridView1.Rows(DataGridView1.Rows.Count() - 1).Cells(7).Value
-            ' Int truncates, so a discount below 1, such as 0,50, takes the Else branch, where the
-            ' discount is subtracted per unit instead of once per line.
-            If Int(TextBox14.Text) <> 0 Then
+            ' Any nonzero discount, including one below 1 such as 0,50, takes this branch, where
+            ' the discount is subtracted once per line.
+            If CDbl(TextBox14.Text) <> 0 Then
                 prezzounitario = DataGridView1.Rows(DataGridView1.Rows.Count() - 1).Cells(9).Value
                 percentualesconto = (DataGridView1.Rows(DataGridView1.Rows.Count() - 1).Cells(7).Value)
                 quantita = DataGridView1.Rows(DataGridView1.Rows.Count() - 1).Cells(1).Value
@@ -268,10 +268,9 @@ Partial Public Class zModRicevutaFiscale
                 DataGridView1.Rows(DataGridView1.Rows.Count() - 1).Cells(8).Value = prezzofinito
             Else
                 Double.TryParse(TextBox12.Text, prezzoinserito)
-                prezzoinserito = Math.Round(prezzoinserito, 3, MidpointRounding.AwayFromZero).ToString & articolo '*******************
-                ' Here the discount is taken from each unit before multiplying by the quantity.
-                ' Example: price 50, rate 22, discount 0,50, quantity 3: (50 + 11 - 0,50) * 3 =
-                ' 181,50.
+                prezzoinserito = Math.Round(prezzoinserito, 3, MidpointRounding.AwayFromZero) '*******************
+                ' Reached only with no discount. Example: price 50, rate 22, quantity 3:
+                ' (50 + 11) * 3 = 183,00.
                 DataGridView1.Rows(DataGridView1.Rows.Count() - 1).Cells(8).Value = Math.Round(Math.Round(prezzoinserito + DataGridView1.Rows(DataGridView1.Rows.Count() - 1).Cells(9).Value * (DataGridView1.Rows(DataGridView1.Rows.Count() - 1).Cells(6).Value / 100) - DataGridView1.Rows(DataGridView1.Rows.Count() - 1).Cells(7).Value, 2, MidpointRounding.AwayFromZero) * DataGridView1.Rows(DataGridView1.Rows.Count() - 1).Cells(1).Value, 2, MidpointRounding.AwayFromZero)
             End If
             '***********************************************************************************************************
