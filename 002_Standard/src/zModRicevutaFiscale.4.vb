@@ -107,6 +107,8 @@ ErrorHandler:
             ' The error is appended to Error.log in the application folder, with the date as
             ' day/month/year and the time as hour:minute.
             File.AppendAllText(logpath, DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbNewLine)
+            If objreader IsNot Nothing AndAlso Not objreader.IsClosed Then objreader.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
         Else
             Exit Sub
         End If
@@ -159,6 +161,8 @@ ErrorHandler:
 
             Dim logpath = Application.StartupPath & "\Error.log"
             File.AppendAllText(logpath, DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbNewLine)
+            If objreader IsNot Nothing AndAlso Not objreader.IsClosed Then objreader.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
         Else
             Exit Sub
         End If
@@ -202,7 +206,7 @@ ErrorHandler:
         ' Button5 is enabled only when every field is filled and the taxable amount does not
         ' exceed price times quantity. For example, price 12,50 and quantity 2 give 25, so a
         ' taxable amount of 25,00 passes and 25,01 does not.
-        If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And Imponibile <= ImponibileRiga Then
+        If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And IsNumeric(TextBox14.Text) And ComboBox2.Text <> "" And ComboBox3.Text <> "" And Imponibile <= ImponibileRiga Then
             Button5.Enabled = True
         Else
             Button5.Enabled = False
@@ -213,7 +217,7 @@ ErrorHandler:
         On Error Resume Next
         Dim Imponibile As Double = TextBox14.Text * 1.0
         Dim ImponibileRiga As Double = (CDbl(TextBox12.Text) * 1.0) * TextBox10.Text
-        If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And Imponibile <= ImponibileRiga Then
+        If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And IsNumeric(TextBox14.Text) And ComboBox2.Text <> "" And ComboBox3.Text <> "" And Imponibile <= ImponibileRiga Then
             Button5.Enabled = True
         Else
             Button5.Enabled = False
@@ -262,7 +266,7 @@ ErrorHandler:
         ' CDbl and the implicit conversions follow the current culture, so "12,50" reads as 12.5
         ' only where the comma is the decimal separator.
         Dim ImponibileRiga As Double = (CDbl(TextBox12.Text) * 1.0) * TextBox10.Text
-        If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And Imponibile <= ImponibileRiga Then
+        If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And IsNumeric(TextBox14.Text) And ComboBox2.Text <> "" And ComboBox3.Text <> "" And Imponibile <= ImponibileRiga Then
             Button5.Enabled = True
         Else
             Button5.Enabled = False
@@ -312,7 +316,7 @@ ErrorHandler:
         On Error Resume Next
         Dim Imponibile As Double = TextBox14.Text * 1.0
         Dim ImponibileRiga As Double = (CDbl(TextBox12.Text) * 1.0) * TextBox10.Text
-        If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And Imponibile <= ImponibileRiga Then
+        If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And IsNumeric(TextBox14.Text) And ComboBox2.Text <> "" And ComboBox3.Text <> "" And Imponibile <= ImponibileRiga Then
             Button5.Enabled = True
         Else
             Button5.Enabled = False
@@ -322,8 +326,8 @@ ErrorHandler:
     Private Sub ComboBox2_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox2.SelectedIndexChanged
         On Error Resume Next
         Dim Imponibile As Double = TextBox14.Text
-        Dim ImponibileRiga As Double = (CDbl(TextBox12.Text))
-        If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And Imponibile <= ImponibileRiga Then
+        Dim ImponibileRiga As Double = (CDbl(TextBox12.Text) * 1.0) * TextBox10.Text
+        If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And IsNumeric(TextBox14.Text) And ComboBox2.Text <> "" And ComboBox3.Text <> "" And Imponibile <= ImponibileRiga Then
             Button5.Enabled = True
         Else
             Button5.Enabled = False
@@ -333,10 +337,9 @@ ErrorHandler:
     Private Sub ComboBox3_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox3.SelectedIndexChanged
         On Error Resume Next
         Dim Imponibile As Double = TextBox14.Text
-        ' Here the taxable amount is compared with the unit price alone, without multiplying by
-        ' the quantity.
-        Dim ImponibileRiga As Double = (CDbl(TextBox12.Text))
-        If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And Imponibile <= ImponibileRiga Then
+        ' Here the taxable amount is compared with the unit price multiplied by the quantity.
+        Dim ImponibileRiga As Double = (CDbl(TextBox12.Text) * 1.0) * TextBox10.Text
+        If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And IsNumeric(TextBox14.Text) And ComboBox2.Text <> "" And ComboBox3.Text <> "" And Imponibile <= ImponibileRiga Then
             Button5.Enabled = True
         Else
             Button5.Enabled = False
@@ -365,9 +368,9 @@ ErrorHandler:
 
     Private Sub Button5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button5.Click
 
-        ' And binds tighter than Or. Button6 is enabled when Button3 is enabled and a payment is
-        ' chosen, or when TextBox20 is filled, or when both TextBox21 and TextBox19 are filled.
-        If Button3.Enabled = True And ComboBox4.Text <> "" Or (TextBox20.Text <> "" Or TextBox21.Text <> "" And TextBox19.Text <> "") Then
+        ' And binds tighter than Or. Button6 is enabled when a payment is chosen and Button3 is
+        ' enabled, or TextBox20 is filled, or both TextBox21 and TextBox19 are filled.
+        If Button3.Enabled = True And ComboBox4.Text <> "" Or (TextBox20.Text <> "" Or TextBox21.Text <> "" And TextBox19.Text <> "") And ComboBox4.Text <> "" Then
             Button6.Enabled = True
         Else
             Button6.Enabled = False
