@@ -95,8 +95,8 @@ errman:
         'tot con iva
         Dim totconiva As Double
         Dim totalesenzaiva As Double = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(5).Value - DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value
-        ' Only the whole part is tested, so a discount such as "0,50" takes the Else branch.
-        If Int(TextBox14.Text) <> 0 Then
+        ' Any nonzero discount, including one such as "0,50", takes this branch.
+        If CDbl(TextBox14.Text) <> 0 Then
             Dim prezzo As Double = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(9).Value
             Dim tot As Double = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value
             Dim nuovo As Double = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(1).Value
@@ -110,8 +110,8 @@ errman:
             DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(8).Value = totale
         Else
             Double.TryParse(TextBox12.Text, neiprice)
-            neiprice = ((Math.Round(neiprice, 3, MidpointRounding.AwayFromZero)).ToString & quanto)
-            ' With no whole-unit discount the VAT is added per unit, the discount is subtracted,
+            neiprice = Math.Round(neiprice, 3, MidpointRounding.AwayFromZero)
+            ' With no discount the VAT is added per unit, the discount is subtracted,
             ' and the result is multiplied by the quantity. Example: price 10, rate 22, discount
             ' 0, quantity 2 gives (10 + 2,2) * 2 = 24,40.
             DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(8).Value = Math.Round(Math.Round(((neiprice + (DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(9).Value * (DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(6).Value / 100))) - (DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value)), 2, MidpointRounding.AwayFromZero) * DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(1).Value, 2, MidpointRounding.AwayFromZero)
@@ -139,13 +139,13 @@ errman:
         Else
             ' The price reloaded into TextBox12 comes from cell 9, the 3-decimal value, not from
             ' the displayed cell 4.
-            ComboBox2.SelectedItem = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(0).Value.ToString
-            TextBox10.Text = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(1).Value.ToString
-            ComboBox5.SelectedItem = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(2).Value.ToString
-            TextBox11.Text = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(3).Value.ToString
-            TextBox12.Text = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(9).Value.ToString
-            ComboBox3.Text = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(6).Value.ToString
-            TextBox14.Text = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value.ToString
+            ComboBox2.SelectedItem = Convert.ToString(DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(0).Value)
+            TextBox10.Text = Convert.ToString(DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(1).Value)
+            ComboBox5.SelectedItem = Convert.ToString(DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(2).Value)
+            TextBox11.Text = Convert.ToString(DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(3).Value)
+            TextBox12.Text = Convert.ToString(DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(9).Value)
+            ComboBox3.Text = Convert.ToString(DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(6).Value)
+            TextBox14.Text = Convert.ToString(DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value)
             Button2.Visible = True
         End If
 
@@ -308,7 +308,7 @@ errman:
     Private Sub ComboBox5_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox5.SelectedIndexChanged
         On Error GoTo errman
         Dim mycmd As MySql.Data.MySqlClient.MySqlCommand
-        Dim myread As MySql.Data.MySqlClient.MySqlDataReader
+        Dim myread As MySql.Data.MySqlClient.MySqlDataReader = Nothing
         ' The shared connection is opened only when it is closed, and it is closed again after the
         ' read.
         If objConnection.State = ConnectionState.Closed Then
@@ -328,6 +328,8 @@ errman:
         End If
         Exit Sub
 errman:
+        If Not myread Is Nothing Then myread.Close()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
         If Err.Number <> 0 Then
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.", MsgBoxStyle.OkOnly)
             File.AppendAllText(Application.StartupPath & "\" & "Error.log", DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
