@@ -73,7 +73,13 @@ Partial Public Class zModRicevutaFiscale
         objCommand0.Parameters.AddWithValue("@Numero", ComboBox7.Text)
         objCommand0.Parameters.AddWithValue("@Anno", ComboBox1.Text)
         objReader = objCommand0.ExecuteReader
-        objReader.Read()
+        If Not objReader.Read() Then
+            objReader.Close()
+            If objConnection.State = ConnectionState.Open Then
+                objConnection.Close()
+            End If
+            Exit Sub
+        End If
         check = CInt(objReader(0))
         objReader.Close()
 
