@@ -134,9 +134,9 @@ ERRORE:
         ' real month is chosen.
         If ComboBox9.Text <> "Selezionare" Then
             ComboBox7.Enabled = True
-            riempinumeri()
             'Controllo che ci siano dati caricati ed in caso positivo li pulisco
             cancellafattura()
+            riempinumeri()
         End If
     End Sub
 
@@ -168,12 +168,13 @@ ERRORE:
         If objConnection.State = ConnectionState.Closed Then
             objConnection.Open()
         End If
+        Dim CercaRis As MySqlDataReader = Nothing
         Try
             Dim CercaStr As Object = "SELECT iva1,iva2,iva3,iva4 FROM IvaRicFisc WHERE IDfattura=" & IDF & ""
             Dim CercaRec As MySqlCommand = New MySqlCommand(CercaStr, objConnection)
             ' When no IvaRicFisc row exists for this receipt, Read finds nothing and reading
             ' CercaRis(0) throws, so the Catch applies the FIVA1..FIVA4 default rates.
-            Dim CercaRis As MySqlDataReader = CercaRec.ExecuteReader
+            CercaRis = CercaRec.ExecuteReader
             CercaRis.Read()
             ' DataGridView2 must already have at least four rows. The percent sign is only for
             ' display, and riempiiva gets the raw values.
@@ -184,6 +185,7 @@ ERRORE:
             riempiiva(CercaRis(0), CercaRis(1), CercaRis(2), CercaRis(3))
             CercaRis.Close()
         Catch ex As Exception
+            If CercaRis IsNot Nothing Then CercaRis.Close()
             DataGridView2.Rows(0).Cells(1).Value = CStr(FIVA1) & "%"
             DataGridView2.Rows(1).Cells(1).Value = CStr(FIVA2) & "%"
             DataGridView2.Rows(2).Cells(1).Value = CStr(FIVA3) & "%"
