@@ -5,9 +5,9 @@ Partial Public Class zModRicevutaFiscale
     Inherits System.Windows.Forms.Form
 
     Private Sub riempifattura()
-        ' Any runtime error jumps to Handler and skips every later step, including closing readers
-        ' and the connection. The State checks before each block only open a connection that is
-        ' closed.
+        ' Any runtime error jumps to Handler and skips every later step; Handler then closes the
+        ' connection and with it any open reader. The State checks before each block only open a
+        ' connection that is closed.
         On Error GoTo Handler
         '-----------------------------------------------------------------------
         cancellafattura()
@@ -205,6 +205,9 @@ Partial Public Class zModRicevutaFiscale
 ' Logs to Error.log beside the executable, and AppendAllText creates the file if it is missing.
 ' Hour and minute are written without zero padding.
 Handler:  ' Error-handling routine.
+        If objConnection.State = ConnectionState.Open Then
+            objConnection.Close()
+        End If
         If Err.Number <> 0 Then
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             File.AppendAllText(Application.StartupPath & "\Error.log", _
@@ -301,11 +304,11 @@ Handler:  ' Error-handling routine.
                 End If
                 DataGridView1.Rows(i).Cells(7).Value = myReader10(7)
                 l = myReader10(4) * myReader10(5) - myReader10(7) + (myReader10(4) * myReader10(5) - myReader10(7)) * myReader10(6)
-                ' Int drops the fraction, so a discount under 1, such as 0.50, takes the Else
-                ' branch. In this branch the discount comes off the whole line once. For example,
+                ' Any non-zero discount, including one under 1, takes this branch. In this
+                ' branch the discount comes off the whole line once. For example,
                 ' price 10, quantity 2, discount 4 and VAT 22 give (10 + (10 - 4/2) * 0.22) * 2 -
                 ' 4 = 19.52, which equals taxable 16 plus VAT 3.52.
-                If Int(DataGridView1.Rows(i).Cells(7).Value) <> 0 Then
+                If CDbl(DataGridView1.Rows(i).Cells(7).Value) <> 0 Then
                     prezzo = p
                     sconto = CDbl(DataGridView1.Rows(i).Cells(7).Value)
                     quantita = CDbl(DataGridView1.Rows(i).Cells(1).Value)
@@ -318,8 +321,8 @@ Handler:  ' Error-handling routine.
                     DataGridView1.Rows(i).Cells(8).Value = newrec
                 Else
                     ' In this branch the discount comes off each unit before the result is
-                    ' multiplied by quantity. For example, price 10, VAT 22, discount 0.50 and
-                    ' quantity 2 give (10 + 2.2 - 0.5) * 2 = 23.40.
+                    ' multiplied by quantity. It is reached only with no discount, so price 10,
+                    ' VAT 22 and quantity 2 give (10 + 2.2 - 0) * 2 = 24.40.
                     percentualeIVA = CInt(IVA * 100)
                     DataGridView1.Rows(i).Cells(8).Value = Math.Round(p + p * (percentualeIVA / 100) - DataGridView1.Rows(i).Cells(7).Value, 2, MidpointRounding.AwayFromZero) * DataGridView1.Rows(i).Cells(1).Value
                 End If
@@ -367,6 +370,12 @@ Handler:  ' Error-handling routine.
         Exit Sub
 ' Same handling as in riempifattura.
 Handler:  ' Error-handling routine.
+        If myReader10 IsNot Nothing AndAlso Not myReader10.IsClosed Then
+            myReader10.Close()
+        End If
+        If objConnection.State = ConnectionState.Open Then
+            objConnection.Close()
+        End If
         If Err.Number <> 0 Then
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             File.AppendAllText(Application.StartupPath & "\Error.log", _
