@@ -67,7 +67,7 @@ Partial Public Class zModRicevutaFiscale
                 End If
                 DataGridView1.Item(7, i).Value = Reader1_1.Item(7)
                 cambq = ((Reader1_1.Item(4) * Reader1_1.Item(5)) - Reader1_1.Item(7)) + (((Reader1_1.Item(4) * Reader1_1.Item(5)) - Reader1_1.Item(7)) * Reader1_1.Item(6))
-                If Int(DataGridView1.Item(7, i).Value) <> 0 Then
+                If CDbl(DataGridView1.Item(7, i).Value) <> 0 Then
                     PrezzoTmp = TotPrec
                     TotSc = DataGridView1.Item(7, i).Value
                     tmpVal = DataGridView1.Item(1, i).Value
@@ -128,6 +128,7 @@ Partial Public Class zModRicevutaFiscale
 ' Grid rows already added stay on the form. The error is shown and appended to Error.log in the
 ' startup folder.
 err_eh:
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
         MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
         File.AppendAllText(Application.StartupPath & "\Error.log", Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
     End Sub
@@ -287,6 +288,7 @@ err_eh:
         If objConnection.State = ConnectionState.Open Then objConnection.Close()
         Exit Sub
 err_eh:
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
         MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
         File.AppendAllText(Application.StartupPath & "\Error.log", Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
     End Sub
@@ -352,6 +354,7 @@ err_eh:
         Dim ivato As Double
         Dim percentuale As String
         Dim aliquota As Integer
+        If Not IsNumeric(TextBox12.Text) Or Not IsNumeric(ComboBox3.Text) Then Exit Sub
         ivato = TextBox12.Text
         percentuale = ComboBox3.Text
         aliquota = ComboBox3.Text
@@ -373,6 +376,7 @@ err_eh:
 
     Private Sub TextBox1_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox1.TextChanged
         'mese Aprile Giugno Settembre Novembre
+        If IsNumeric(ComboBox9.Text) And IsNumeric(TextBox1.Text) Then
         If (ComboBox9.Text = 11 Or (ComboBox9.Text = 9 Or ComboBox9.Text = 4 Or ComboBox9.Text = 6)) And TextBox1.Text <> "" Then
             If TextBox1.Text > 30 Then
                 ' Writing to Text raises TextChanged again. The second pass finds the day within
@@ -390,6 +394,7 @@ err_eh:
                     TextBox1.Text = 31
                 End If
             End If
+        End If
         End If
         ' The lines are recalculated only once the day is numeric, so an empty box skips the
         ' recalculation.
