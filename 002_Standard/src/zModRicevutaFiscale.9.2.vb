@@ -199,6 +199,8 @@ Partial Public Class zModRicevutaFiscale
         End If
 errHandler:
         If Err.Number <> 0 Then
+            If rif4 IsNot Nothing AndAlso Not rif4.IsClosed Then rif4.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" + Err.Number.ToString + " in Form " + Me.Name.ToString + vbNewLine + "Contattare il Fornitore del Software per segnalare l'errore.")
 
             ' Write text to log file.
@@ -289,19 +291,19 @@ errHandler:
     Private Sub TextBox1_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox1.TextChanged
         ' Caps the day by month: 30 for April, June, September and November, 29 for February in
         ' any year, 31 otherwise.
-        If (ComboBox9.Text = 11 Or ComboBox9.Text = 9 Or ComboBox9.Text = 4 Or ComboBox9.Text = 6) And TextBox1.Text <> "" Then
+        If (Val(ComboBox9.Text) = 11 Or Val(ComboBox9.Text) = 9 Or Val(ComboBox9.Text) = 4 Or Val(ComboBox9.Text) = 6) And TextBox1.Text <> "" Then
             ' Setting TextBox1.Text here raises TextChanged again. The second pass finds the value
             ' within the cap, so it stops there.
-            If TextBox1.Text > 30 Then TextBox1.Text = 30
+            If Val(TextBox1.Text) > 30 Then TextBox1.Text = 30
         Else
             If TextBox1.Text <> "" Then
-                If ComboBox9.Text = 2 Then
-                    If Int(TextBox1.Text) > 29 Then
+                If Val(ComboBox9.Text) = 2 Then
+                    If Int(Val(TextBox1.Text)) > 29 Then
                         TextBox1.Text = 29
                     End If
 
                 Else
-                    If TextBox1.Text > 31 Then TextBox1.Text = 31
+                    If Val(TextBox1.Text) > 31 Then TextBox1.Text = 31
                 End If
             End If
         End If
