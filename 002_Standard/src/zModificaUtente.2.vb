@@ -154,7 +154,7 @@ fineerrata9:
 1029:       reader23.Read()
 1030:       S9 = reader23.Item(0)
 1031:       reader23.Close()
-1032:       If S9 = ComboBox2.Text Then
+1032:       If S9 = ComboBox2.Text And TextBox3.Text = TextBox4.Text Then
 1034:           Query14 = "UPDATE Utente2 SET Nome=@Nome WHERE ID=1"
 1035:           objCommand8 = New MySqlCommand(Query14, objConnection)
                 objCommand8.Parameters.AddWithValue("@Nome", TextBox1.Text)
@@ -165,6 +165,7 @@ fineerrata9:
 1041:       TextBox8.Text = "Controllare la Password"
 1042:       TextBox3.Text = ""
 1043:       TextBox4.Text = ""
+            objConnection.Close()
 1044:       Exit Sub
 1045:   End If
         'PASSWORD A COD INIZIO
@@ -329,7 +330,7 @@ fineerrata11:
 725:            carattere = 159
 730:        End If
 735:    End If
-736:    If carattere - CodificaCarattereT > 255 Then
+736:    If carattere - CodificaCarattereT < 1 Then
 740:        carattere = carattere + 255
 745:    End If
 750:    risultato = Chr(carattere - CodificaCarattereT).ToString
@@ -456,6 +457,7 @@ fineerrata11:
         Exit Sub
 fineerrata12:
         If Err.Number <> 0 Then
+            If reader IsNot Nothing AndAlso Not reader.IsClosed Then reader.Close()
             MsgBox("Unexpected error" + Err.Number.ToString + " in Form " + Me.Name.ToString + vbCrLf + "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim FILE_NAME As String
             FILE_NAME = Application.StartupPath & "\Error.log"
