@@ -181,7 +181,7 @@ Public Class zPrimaNota
         datareader.Read()
         Permesso = datareader(0)
         datareader.Close()
-        ' With no matching rows the grid stays empty and TextBox1 keeps its previous text.
+        ' With no matching rows the grid stays empty and TextBox1 shows "0,00".
         If Permesso > 0 Then
             StrQuery = "SELECT ID,Data01,Note1,CampoA2,CampoV1 FROM Table07 WHERE Data01>'" & Principale.DataMySql(Data3, "D") & "' AND  Data01<'" & Principale.DataMySql(Data4, "D") & "' ORDER BY Data01,ID ASC"
             objCommand = New MySqlCommand(StrQuery, objConnection)
@@ -234,6 +234,8 @@ Public Class zPrimaNota
                 Decimali = ",00"
             End If
             TextBox1.Text = Importo & Decimali
+        Else
+            TextBox1.Text = "0,00"
         End If
         If objConnection.State = ConnectionState.Open Then
             objConnection.Close()
@@ -385,6 +387,7 @@ Err_DataGridView1_CellContentClick:
             PrintPreviewDialog1.Document.PrinterSettings.PrinterName = Principale.TextBox8.Text
         End If
         PrintPreviewDialog1.ShowDialog()
+        PrintPreviewDialog1.Dispose()
     End Sub
 
 End Class
