@@ -192,8 +192,7 @@ errHand:
     End If
     ' Totals are added from the current row before sistemadecimaliMOD turns its amounts into
     ' padded text.
-    modificariga()
-    aggiornatotaliMOD()
+    If modificariga() Then aggiornatotaliMOD()
     sistemadecimaliMOD()
     Button2.Visible = False
     ' From here on an error skips the failing statement. A TextBox14 or TextBox12 that does not

@@ -9,7 +9,7 @@ Partial Public Class zRevOrdinazione
     ''' Takes the current row's old amounts out of the per-rate totals (DataGridView2) and the
     ''' overall totals (DataGridView3), then overwrites the row with the edited values.
     ''' </summary>
-    Private Sub modificariga()
+    Private Function modificariga() As Boolean
         'testo imposta il contenuto del datagridivew
         On Error GoTo Errore
 
@@ -38,6 +38,8 @@ Partial Public Class zRevOrdinazione
             ALIQ = FIVA4
         End If
 
+        Dim sconto As Double = CDbl(TextBox14.Text)
+        modificariga = True
         DataGridView2.Rows(I).Cells(0).Value = Math.Round(DataGridView2.Rows(I).Cells(0).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value, 2, MidpointRounding.AwayFromZero)
 
         DataGridView2.Rows(I).Cells(2).Value = Math.Round(DataGridView2.Rows(I).Cells(2).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value, 2, MidpointRounding.AwayFromZero)
@@ -102,7 +104,7 @@ Partial Public Class zRevOrdinazione
         '.........................................................................................
 
 
-        If Int(TextBox14.Text) <> 0 Then
+        If sconto <> 0 Then
             Dim PD7 As Double
             Dim PD1, PD2, PD3 As Double
             Dim PD5 As Integer
@@ -124,7 +126,7 @@ Partial Public Class zRevOrdinazione
             DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(8).Value = PD8
         Else
             Double.TryParse(TextBox12.Text, seno)
-            seno = Math.Round(seno, 3, MidpointRounding.AwayFromZero).ToString & denghhhhh
+            seno = Math.Round(seno, 3, MidpointRounding.AwayFromZero)
             ' Example: price 10, rate 22, discount 0, quantity 2 gives round(10 + 2.2, 2) * 2 =
             ' 24.4.
             DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(8).Value = Math.Round(Math.Round((seno + (DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(9).Value * (DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(6).Value / 100))) - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value, 2, MidpointRounding.AwayFromZero) * DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(1).Value, 2, MidpointRounding.AwayFromZero)
@@ -140,7 +142,7 @@ Errore:
             File.AppendAllText(percpath, DateTime.Now.Day.ToString() & "/" & DateTime.Now.Month.ToString() & "/" & DateTime.Now.Year.ToString() & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & CType(Err.Number, String) & " Line:" & CType(Err.Erl, String) & " in Form " & Me.Name.ToString() & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
         End If
 
-    End Sub
+    End Function
 
     Private Sub ComboBox6_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox6.SelectedIndexChanged
         If objConnection.State = ConnectionState.Closed Then
@@ -159,18 +161,21 @@ Errore:
         objCommand = New MySqlCommand(STRINCQ, objConnection)
         objCommand.Parameters.AddWithValue("@ARTIVA", ARTIVA)
         objReader = objCommand.ExecuteReader()
-        ' Read elements
-        objReader.Read()
+        Try
+            ' Read elements
+            objReader.Read()
 
-        ' Only the first returned row is read into TextBox13.
-        TextBox13.Text = objReader.Item(0).ToString
-        objReader.Close()
+            ' Only the first returned row is read into TextBox13.
+            TextBox13.Text = objReader.Item(0).ToString
+        Finally
+            objReader.Close()
 
-        If objConnection.State = ConnectionState.Open Then
+            If objConnection.State = ConnectionState.Open Then
 
-            objConnection.Close()
+                objConnection.Close()
 
-        End If
+            End If
+        End Try
 
     End Sub
 
