@@ -218,8 +218,8 @@ ERR_aggiornatotali:
         ' Cell 5 is quantity times cell 4. For example, "2" times "15,00" gives 30.
         DataGridView1.Rows.Item(DataGridView1.Rows.Count - 1).Cells(5).Value = (DataGridView1.Rows.Item(DataGridView1.Rows.Count - 1).Cells(1).Value * DataGridView1.Rows.Item(DataGridView1.Rows.Count - 1).Cells(4).Value)
         prezzoscontato = DataGridView1.Rows.Item(DataGridView1.Rows.Count - 1).Cells(5).Value - DataGridView1.Rows.Item(DataGridView1.Rows.Count - 1).Cells(7).Value
-        ' Int truncates, so a value below 1 such as 0,5 takes the Else branch.
-        If (Int(TextBox14.Text) <> 0) Then
+        ' Any non-zero value, including one below 1 such as 0,5, takes the first branch.
+        If (CDbl(TextBox14.Text) <> 0) Then
             prezzolordo = DataGridView1.Rows.Item(DataGridView1.Rows.Count - 1).Cells(9).Value
             montotrasportoriga = DataGridView1.Rows.Item(DataGridView1.Rows.Count - 1).Cells(7).Value
             costounitario = DataGridView1.Rows.Item(DataGridView1.Rows.Count - 1).Cells(1).Value
@@ -234,7 +234,7 @@ ERR_aggiornatotali:
         Else
             Double.TryParse(TextBox12.Text, costounitario)
             ' The text is converted back to Double, so it must parse in the current culture.
-            costounitario = (Math.Round(costounitario, 3, MidpointRounding.AwayFromZero).ToString & numero_decimale)
+            costounitario = (Math.Round(costounitario, 3, MidpointRounding.AwayFromZero).ToString)
             ' Cell 8 is round(cost + cell9 * vat/100 - cell7) times quantity. With 10, 22% and 0
             ' over 2 units: 12,2 * 2 = 24,40.
             DataGridView1.Rows.Item(DataGridView1.Rows.Count - 1).Cells(8).Value = Math.Round(Math.Round(((costounitario + DataGridView1.Rows.Item(DataGridView1.Rows.Count - 1).Cells(9).Value * (DataGridView1.Rows.Item(DataGridView1.Rows.Count - 1).Cells(6).Value / 100)) - DataGridView1.Rows.Item(DataGridView1.Rows.Count - 1).Cells(7).Value), 2, MidpointRounding.AwayFromZero) * DataGridView1.Rows.Item(DataGridView1.Rows.Count - 1).Cells(1).Value, 2, MidpointRounding.AwayFromZero)
