@@ -45,7 +45,9 @@ Partial Public Class zModPreventivo
         ' With a logo file, the shop details go in small 7pt text under the image. Without one,
         ' they are printed larger at the top in its place.
         If (File.Exists(Percorrenza)) Then
-            e.Graphics.DrawImage(Image.FromFile(Percorrenza), 40, 10, 200, 100)
+            Dim Logo As Image = Image.FromFile(Percorrenza)
+            e.Graphics.DrawImage(Logo, 40, 10, 200, 100)
+            Logo.Dispose()
             Rigo = dr(1).ToString ' Descrizione Azienda
             e.Graphics.DrawString(Rigo, Font7Bold, Brushes.Black, 40, 111)
             Rigo = dr(2).ToString & "   N° " & dr(3).ToString    ' Indirizzo
@@ -502,6 +504,14 @@ Partial Public Class zModPreventivo
 ' This label is reached both by falling through after a normal page and by an error. Err.Number 0
 ' means the page printed without error.
 Errore:
+        If dr IsNot Nothing AndAlso Not dr.IsClosed Then dr.Close()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
+        Font8.Dispose()
+        Font10.Dispose()
+        Font12.Dispose()
+        Font10Bold.Dispose()
+        Font16Bold.Dispose()
+        Font7Bold.Dispose()
         If Err.Number <> 0 Then
             MsgBox("Unexpected error" & CStr(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             ' Appends one line per error to Error.log in the application folder, creating the file
