@@ -23,6 +23,7 @@ Partial Public Class zModPreventivo
     ''' after the first lookup is keyed on that quote's ID, so the lookup must come first.
     ''' </summary>
     Private Sub emettifattura()
+        On Error GoTo Err_
 
 
         Dim utente2021 As String = ""
@@ -449,9 +450,13 @@ Partial Public Class zModPreventivo
         End If
 
 
+Err_:
         ' Log line layout: day/month/year unpadded, then the hour and minute, error number, Erl,
         ' form name and description, appended to Error.log in the startup folder.
         If Err.Number <> 0 Then
+            If objConnection.State = ConnectionState.Open Then
+                objConnection.Close()
+            End If
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
 
             Const attachment As String = "\Error.log"
