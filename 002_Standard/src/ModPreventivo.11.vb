@@ -89,7 +89,7 @@ Partial Public Class ModPreventivo
         imp = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value
 
         'iva
-        If Int(TextBox14.Text) <> 0 Then
+        If CDbl(TextBox14.Text) <> 0 Then
             Dim iva As Double
             Dim itel As Double
             Dim impl As Double
@@ -111,7 +111,7 @@ Partial Public Class ModPreventivo
         Else
             ITE = 0
             Double.TryParse(TextBox12.Text, ITE)
-            ITE = Math.Round(ITE, 3, MidpointRounding.AwayFromZero).ToString & stringa1
+            ITE = Math.Round(ITE, 3, MidpointRounding.AwayFromZero)
 
             ' For example, price 10, rate 22, discount 0 and quantity 2 give round(10 + 2,2 - 0) *
             ' 2 = 24,4.
@@ -146,12 +146,14 @@ errorh:
         Dim objDataReader3 As OleDbDataReader
         objDataReader3 = objCommand3.ExecuteReader()
         ' A matching ARTIVA row is expected. Only the first column of the first row is shown.
-        objDataReader3.Read()
-        TextBox13.Text = objDataReader3.Item(0).ToString
-        objDataReader3.Close()
+        Try
+            If objDataReader3.Read() Then TextBox13.Text = objDataReader3.Item(0).ToString
+        Finally
+            objDataReader3.Close()
 
-        If objConnection.State = ConnectionState.Open Then
-            objConnection.Close()
-        End If
+            If objConnection.State = ConnectionState.Open Then
+                objConnection.Close()
+            End If
+        End Try
     End Sub
 End Class
