@@ -239,7 +239,7 @@ Errore:
         pezzi = TextBox10.Text
         Dim FORME As Double
         FORME = qta * pezzi
-        If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" Then
+        If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And IsNumeric(TextBox14.Text) And ComboBox2.Text <> "" And ComboBox3.Text <> "" Then
             ' Example: TextBox14 = 5, TextBox12 = 2, TextBox10 = 3 gives 5 <= 6, so Button5 is
             ' enabled. TextBox14 = 7 would disable it.
             If giacenza <= FORME Then
