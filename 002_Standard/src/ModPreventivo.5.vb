@@ -75,7 +75,7 @@ Err_:
         Dim costounit As Double
 
 
-        Double.TryParse(TextBox12.Text, costounit)
+        If Not Double.TryParse(TextBox12.Text, costounit) Then MsgBox("Prezzo non valido: la riga viene inserita con importo zero.")
         DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(4).Value = Math.Round((costounit), 2, MidpointRounding.AwayFromZero).ToString & ultimaparte
         ' Cells(9) keeps three decimals. It is what CellClick reloads into TextBox12 and what the
         ' VAT formulas use, while Cells(4) keeps two decimals for display and for Cells(5).
@@ -104,9 +104,8 @@ Err_:
         DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(5).Value = (DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(1).Value * DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(4).Value)
         Dim totaledareg As Double = CDbl(DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(5).Value - DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value)
 
-        ' Only the integer part of the discount is tested, so a discount such as "0,50" takes the
-        ' second branch.
-        If Int(TextBox14.Text) <> 0 Then
+        ' Any discount other than zero, "0,50" included, takes the first branch.
+        If CDbl(TextBox14.Text) <> 0 Then
 
 
             Dim imponibilenetto As Double
@@ -132,7 +131,7 @@ Err_:
         Else
 
             Double.TryParse(TextBox12.Text, costounit)
-            costounit = Math.Round(costounit, 3, MidpointRounding.AwayFromZero).ToString & ultimaparte
+            costounit = Math.Round(costounit, 3, MidpointRounding.AwayFromZero)
             ' Here the discount is taken off each unit before multiplying by quantity, and
             ' rounding happens twice. Example: price 10, rate 22, discount 0, qty 3 gives
             ' round(12,20) × 3 = 36,60.
@@ -255,9 +254,17 @@ Err_:
     Private Sub controlloartiva()
 
         Dim i As Integer = 0
+        If DataGridView1.RowCount = 0 Then
+            ARTIVA = 0
+            ComboBox6.Enabled = True
+            ComboBox6.Visible = False
+            TextBox13.Visible = False
+            Label17.Visible = False
+            Label18.Visible = False
+        End If
         While i <= DataGridView1.RowCount - 1
             ' The first row with rate "0" switches to exempt mode and stops the loop. On an empty
-            ' grid the loop never runs and the previous state stays.
+            ' grid the controls are set to the non-exempt state above.
             If DataGridView1.Rows(i).Cells(6).Value = "0" Then
                 ARTIVA = 1
                 ComboBox6.Enabled = False
