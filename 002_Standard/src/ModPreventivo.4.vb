@@ -321,7 +321,7 @@ Errore:
         a = TextBox14.Text * 1.0
         b = (TextBox12.Text * 1.0) * TextBox10.Text
 
-        If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And a <= b Then
+        If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And IsNumeric(TextBox14.Text) And ComboBox2.Text <> "" And ComboBox3.Text <> "" And a <= b Then
             Button5.Enabled = True
         Else
             Button5.Enabled = False
@@ -369,7 +369,7 @@ Errore:
         d = TextBox12.Text
 
         a = TextBox14.Text
-        b = TextBox12.Text
+        b = (TextBox12.Text * 1.0) * TextBox10.Text
 
         If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And a <= b Then
             Button5.Enabled = True
