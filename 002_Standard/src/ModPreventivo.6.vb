@@ -13,6 +13,7 @@ Partial Public Class ModPreventivo
     Friend WithEvents ComboBox9 As System.Windows.Forms.ComboBox
 
     Private Sub emettifattura()
+        On Error GoTo Err_
 
         Dim istruzioneSql As String
         Dim cmd, cmd1 As OleDbCommand
@@ -300,7 +301,11 @@ Partial Public Class ModPreventivo
             objConnection.Close()
         End If
 
+Err_:
         If Err.Number <> 0 Then
+            If objConnection.State = ConnectionState.Open Then
+                objConnection.Close()
+            End If
 
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
 
