@@ -54,7 +54,9 @@ Partial Public Class ModPreventivo
         ' With a logo the header text is 7pt bold below the 200x100 logo, starting at y 111.
         ' Without one it is 11pt bold from y 20, stepping 25 per line.
         If System.IO.File.Exists(PathLogo) = True Then
-            e.Graphics.DrawImage(Bitmap.FromFile(PathLogo), 40, 10, 200, 100)
+            Dim Logo As Image = Bitmap.FromFile(PathLogo)
+            e.Graphics.DrawImage(Logo, 40, 10, 200, 100)
+            Logo.Dispose()
 
             MyString = dtrDati.Item(1).ToString
             e.Graphics.DrawString(MyString, fontG7, Brushes.Black, 40, 111)
@@ -553,6 +555,14 @@ Partial Public Class ModPreventivo
             objConnection.Close()
         End If
 L0:
+        If dtrDati IsNot Nothing AndAlso Not dtrDati.IsClosed Then dtrDati.Close()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
+        fontS8.Dispose()
+        fontP10.Dispose()
+        fontG11.Dispose()
+        fontG10.Dispose()
+        fontG16.Dispose()
+        fontG7.Dispose()
         ' The error is shown and a line is appended to Error.log in the program's startup folder.
         ' The print page ends without setting HasMorePages here.
         If Not Err.Number = 0 Then
