@@ -48,7 +48,9 @@ Partial Public Class zModRicevutaFiscale
         ' When the logo file exists, the header is drawn in 7 pt below the logo. Without it,
         ' the header uses 11 pt from the top of the page.
         If System.IO.File.Exists(imglogoFat) Then
-            e.Graphics.DrawImage(Image.FromFile(imglogoFat), 40, 10, 200, 100)
+            Dim imgLogo As Image = Image.FromFile(imglogoFat)
+            e.Graphics.DrawImage(imgLogo, 40, 10, 200, 100)
+            imgLogo.Dispose()
             Dim strIstituto As String = rstcassa.Item(1).ToString
             e.Graphics.DrawString(strIstituto, fdati, Brushes.Black, 40, 111)
             Dim straddress As String = rstcassa.Item(2).ToString + "   N° " + rstcassa.Item(3).ToString
@@ -540,6 +542,8 @@ Partial Public Class zModRicevutaFiscale
 ErrorHandler:
         'ERROR HANDLING 
         If Err.Number <> 0 Then
+            If rstcassa IsNot Nothing AndAlso Not rstcassa.IsClosed Then rstcassa.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & _
                 "Contattare il Fornitore del Software per segnalare l'errore.")
             ' Inserisci in un file di log
