@@ -65,7 +65,9 @@ Partial Public Class zModRicevutaFiscale
         'controlliamo se il file esiste
         If File.Exists(strLogo) Then
             'stampiamo logo e testo
-            e.Graphics.DrawImage(System.Drawing.Image.FromFile(strLogo), 40, 10, 200, 100)
+            Dim imgLogo As System.Drawing.Image = System.Drawing.Image.FromFile(strLogo)
+            e.Graphics.DrawImage(imgLogo, 40, 10, 200, 100)
+            imgLogo.Dispose()
 
             stringadescrizione = DatiTesto(1).ToString
             e.Graphics.DrawString(stringadescrizione, fntsottotitolo, System.Drawing.Brushes.Black, 40, 111)
@@ -203,9 +205,9 @@ Partial Public Class zModRicevutaFiscale
                 Else
                     Dim RigheGenerate As Integer
                     ' A description of 35 or more characters is split into 35-character pieces,
-                    ' one print line each. For example, 50 characters give Int(50/36)+1 = 2 lines:
+                    ' one print line each. For example, 50 characters give Int(50/35)+1 = 2 lines:
                     ' 35 characters, then 15.
-                    RigheGenerate = Int(Me.DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length / 36) + 1
+                    RigheGenerate = Int(Me.DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length / 35) + 1
                     Dim NumCarDescrizione As Integer = 0
 
                     For J As Integer = 0 To RigheGenerate - 1
@@ -625,6 +627,12 @@ Errore:
             ' Each error appends one line to Error.log in the application folder, with
             ' day/month/year, hour:minute, error number and description.
             System.IO.File.AppendAllText(Application.StartupPath & "\Error.log", Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
+            If DatiTesto IsNot Nothing AndAlso Not DatiTesto.IsClosed Then DatiTesto.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
+            STARTC = 0
+            ENDC = 0
+            NumPagParziale = 1
+            RIGHEfatte = 0
         Else
 
         End If
