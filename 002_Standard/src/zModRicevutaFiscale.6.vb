@@ -38,6 +38,7 @@ Partial Public Class zModRicevutaFiscale
 
         Dim M1 As Double
 
+        Try
         If objConnection.State = ConnectionState.Closed Then
             objConnection.Open()
         End If
@@ -473,9 +474,11 @@ Partial Public Class zModRicevutaFiscale
 
         'FINE REGISTRO OPERAZIONI
 
+        Finally
         If objConnection.State = ConnectionState.Open Then
             objConnection.Close()
         End If
+        End Try
         If objConnection.State = ConnectionState.Open Then
             objConnection.Close()
         End If
