@@ -108,9 +108,8 @@ errHand:    ' Error-handling routine.
         TotaleNoScont = DataGridView1.Rows.Item(DataGridView1.Rows.Count - 1).Cells(5).Value - DataGridView1.Rows.Item(DataGridView1.Rows.Count - 1).Cells(7).Value
 
 
-        ' Int truncates toward negative infinity, so "0,5" counts as zero and goes to the Else
-        ' branch, where Cells(7) is taken per unit before multiplying by Cells(1).
-        If Int(TextBox14.Text) <> 0 Then
+        ' Any nonzero Cells(7), including one such as "0,5", takes this branch.
+        If CDbl(TextBox14.Text) <> 0 Then
 
             Dim Pri, ValScont, Pmens, difference, valoreTasse As Double
             Dim tasse As Integer
@@ -133,9 +132,7 @@ errHand:    ' Error-handling routine.
             DataGridView1.Rows.Item(DataGridView1.Rows.Count - 1).Cells(8).Value = totaleRigaIvato
         Else
             Double.TryParse(TextBox12.Text, doubleIvato)
-            ' stringheTesto now holds the suffix chosen for TextBox14, not TextBox12. The
-            ' assignment turns the joined text back into a Double using the current culture.
-            doubleIvato = Math.Round(doubleIvato, 3, System.MidpointRounding.AwayFromZero).ToString & stringheTesto
+            doubleIvato = Math.Round(doubleIvato, 3, System.MidpointRounding.AwayFromZero)
             ' Example: price 10, rate 22, Cells(7) 0, Cells(1) 2 gives round(10 + 10 * 22 / 100 -
             ' 0, 2) * 2 = 24,40.
             DataGridView1.Rows.Item(DataGridView1.Rows.Count - 1).Cells(8).Value = Math.Round(Math.Round(doubleIvato + DataGridView1.Rows.Item(DataGridView1.Rows.Count - 1).Cells(9).Value * (DataGridView1.Rows.Item(DataGridView1.Rows.Count - 1).Cells(6).Value / 100) - DataGridView1.Rows.Item(DataGridView1.Rows.Count - 1).Cells(7).Value, 2, System.MidpointRounding.AwayFromZero) * DataGridView1.Rows.Item(DataGridView1.Rows.Count - 1).Cells(1).Value, 2, System.MidpointRounding.AwayFromZero)
