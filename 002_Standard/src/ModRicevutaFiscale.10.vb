@@ -93,9 +93,8 @@ Partial Public Class ModRicevutaFiscale
             DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(1).Value * DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(4).Value
         TOTALELORDONOIVA = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value
 
-        ' Int truncates downward, so a discount of 0 up to just under 1 takes the Else branch. For
-        ' example, 0,50 gives 0.
-        If Int(TextBox14.Text) <> 0 Then
+        ' Any nonzero discount, including one below 1 such as 0,50, takes this branch.
+        If CDbl(TextBox14.Text) <> 0 Then
             Dim totalenettodopoextra As Double = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(9).Value
             Dim vecchiosginoriga1 As Double = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value
             Dim quantita As Double = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(1).Value
@@ -110,10 +109,10 @@ Partial Public Class ModRicevutaFiscale
         Else
             Double.TryParse(TextBox12.Text, PREZZOLORDONOIVA)
             Dim prezzoivatomq As Double
-            prezzoivatomq = Math.Round(PREZZOLORDONOIVA, 3, MidpointRounding.AwayFromZero).ToString & [decimal]
+            prezzoivatomq = Math.Round(PREZZOLORDONOIVA, 3, MidpointRounding.AwayFromZero)
             PREZZOLORDONOIVA = (prezzoivatomq)
-            ' The discount comes off each unit before multiplying by quantity. For example, price
-            ' 10, VAT 22, discount 0,50 and quantity 3 give 11.70 * 3 = 35.10.
+            ' Reached only with no discount. For example, price 10, VAT 22 and quantity 3 give
+            ' 12.20 * 3 = 36.60.
             DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(8).Value = Math.Round(Math.Round(PREZZOLORDONOIVA + DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(9).Value * (DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(6).Value / 100) - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value, 2, MidpointRounding.AwayFromZero) * DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(1).Value, 2, MidpointRounding.AwayFromZero)
         End If
 
