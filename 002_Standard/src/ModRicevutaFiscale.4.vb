@@ -225,7 +225,7 @@ err_riempiPagamento:
         ' Button5 needs every field and both lists filled, and the amount in TextBox14 must not
         ' exceed price times quantity, e.g. price 10,50 and quantity 2 allow up to 21,00 but not
         ' 21,01.
-        If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And imponibile <= tot Then
+        If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And IsNumeric(TextBox14.Text) And ComboBox2.Text <> "" And ComboBox3.Text <> "" And imponibile <= tot Then
             Button5.Enabled = True
         Else
             Button5.Enabled = False
@@ -245,7 +245,7 @@ err_riempiPagamento:
         tot = CDbl(TextBox12.Text * 1) * CDbl(TextBox10.Text)
 
 
-        If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And imponibile <= tot Then
+        If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And IsNumeric(TextBox14.Text) And ComboBox2.Text <> "" And ComboBox3.Text <> "" And imponibile <= tot Then
             Button5.Enabled = True
         Else
             Button5.Enabled = False
@@ -308,7 +308,7 @@ err_riempiPagamento:
         tot = CDbl(TextBox12.Text * 1) * CDbl(TextBox10.Text)
 
 
-        If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And imponibile <= tot Then
+        If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And IsNumeric(TextBox14.Text) And ComboBox2.Text <> "" And ComboBox3.Text <> "" And imponibile <= tot Then
             Button5.Enabled = True
         Else
             Button5.Enabled = False
@@ -369,7 +369,7 @@ err_riempiPagamento:
         tot = CDbl(TextBox12.Text * 1) * CDbl(TextBox10.Text)
 
 
-        If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And imponibile <= tot Then
+        If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And IsNumeric(TextBox14.Text) And ComboBox2.Text <> "" And ComboBox3.Text <> "" And imponibile <= tot Then
             Button5.Enabled = True
         Else
             Button5.Enabled = False
@@ -386,13 +386,12 @@ err_riempiPagamento:
 
 
 
-        ' Here the amount is compared with the price in TextBox12 alone, not price times quantity
-        ' as in the text handlers.
+        ' Here, as in the text handlers, the amount is compared with price times quantity.
         imponibile = CDbl(TextBox14.Text)
-        tot = CDbl(TextBox12.Text)
+        tot = CDbl(TextBox12.Text) * CDbl(TextBox10.Text)
 
 
-        If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And imponibile <= tot Then
+        If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And IsNumeric(TextBox14.Text) And ComboBox2.Text <> "" And ComboBox3.Text <> "" And imponibile <= tot Then
             Button5.Enabled = True
         Else
             Button5.Enabled = False
@@ -409,10 +408,10 @@ err_riempiPagamento:
         Dim imponibile As Double = 0
 
         imponibile = CDbl(TextBox14.Text)
-        tot = CDbl(TextBox12.Text)
+        tot = CDbl(TextBox12.Text) * CDbl(TextBox10.Text)
 
 
-        If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And imponibile <= tot Then
+        If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And IsNumeric(TextBox14.Text) And ComboBox2.Text <> "" And ComboBox3.Text <> "" And imponibile <= tot Then
             Button5.Enabled = True
         Else
             Button5.Enabled = False
@@ -450,8 +449,8 @@ err_riempiPagamento:
     Private Sub Button5_Click(sender As System.Object, e As System.EventArgs) Handles Button5.Click
 
         ' And binds tighter than Or, so this reads (Button3 enabled and a payment chosen) or
-        ' TextBox20 filled or (TextBox21 and TextBox19 both filled).
-        If Button3.Enabled = True And ComboBox4.Text <> "" Or TextBox20.Text <> "" Or TextBox21.Text <> "" And TextBox19.Text <> "" Then
+        ' (TextBox20 filled or TextBox21 and TextBox19 both filled, and a payment chosen).
+        If Button3.Enabled = True And ComboBox4.Text <> "" Or (TextBox20.Text <> "" Or TextBox21.Text <> "" And TextBox19.Text <> "") And ComboBox4.Text <> "" Then
             Button6.Enabled = True
         Else
             Button6.Enabled = False
