@@ -207,8 +207,8 @@ errHand:
 
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
         ' And binds tighter than Or, so the second group is true when TextBox20 is filled, or when
-        ' both TextBox21 and TextBox19 are filled.
-        If (Button3.Enabled And ComboBox4.Text <> "") Or (TextBox20.Text <> "" Or TextBox21.Text <> "" And TextBox19.Text <> "") Then
+        ' both TextBox21 and TextBox19 are filled; either way a payment must be chosen.
+        If (Button3.Enabled And ComboBox4.Text <> "") Or ((TextBox20.Text <> "" Or TextBox21.Text <> "" And TextBox19.Text <> "") And ComboBox4.Text <> "") Then
             Button6.Enabled = True
         Else
             Button6.Enabled = False
@@ -229,7 +229,7 @@ errHand:
         B = (CDbl(TextBox12.Text) * CDbl(1)) * CDbl(TextBox10.Text)
         ' TextBox14 may not exceed TextBox12 times TextBox10; for example 12 and 3 allow at most
         ' 36.
-        If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And A <= B Then
+        If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And IsNumeric(TextBox14.Text) And ComboBox2.Text <> "" And ComboBox3.Text <> "" And A <= B Then
             Button5.Enabled = True
         Else
             Button5.Enabled = False
