@@ -262,6 +262,7 @@ Errore:
         Dim aliquota As Integer
         Dim stop1 As String
 
+        If Not IsNumeric(TextBox12.Text) Or Not IsNumeric(ComboBox3.Text) Then Exit Sub
         totaleivata = CDbl(TextBox12.Text)
 
         stop1 = ComboBox3.Text
@@ -292,6 +293,7 @@ Errore:
         ' Months 4, 6, 9 and 11 cap the day at 30, February at 29, and the rest at 31. Writing the
         ' capped value raises TextChanged again, but the new value is in range, so it stops after
         ' one more pass.
+        If IsNumeric(ComboBox9.Text) And IsNumeric(TextBox1.Text) Then
         If (ComboBox9.Text = 11 Or ComboBox9.Text = 9 Or ComboBox9.Text = 4 Or ComboBox9.Text = 6) And TextBox1.Text <> "" Then
             If TextBox1.Text > 30 Then
                 TextBox1.Text = "30"
@@ -306,6 +308,7 @@ Errore:
                     TextBox1.Text = "31"
                 End If
             End If
+        End If
         End If
         ' Every numeric change of the day recalculates the lines, MODrighe before MODrighe2.
         If TextBox1.Text <> "" And IsNumeric(TextBox1.Text) Then
