@@ -210,9 +210,8 @@ NEXT_aggiornatotali:
         Dim IMPONIBILE As Double
         IMPONIBILE = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(5).Value - DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value
 
-        ' Int truncates, so a discount below 1, such as 0,50, takes the Else branch, where it is
-        ' subtracted once per unit before multiplying by quantity.
-        If Int(TextBox14.Text) <> 0 Then
+        ' Any nonzero discount, including one below 1 such as 0,50, takes this branch.
+        If CDbl(TextBox14.Text) <> 0 Then
             Dim IMP_UNI As Double
             Dim SCONTO As Double
             Dim QTA1 As Double
@@ -233,7 +232,7 @@ NEXT_aggiornatotali:
             DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(8).Value = STR
         Else
             Double.TryParse(TextBox12.Text, IMP)
-            IMP = (Math.Round(IMP, 3, MidpointRounding.AwayFromZero)).ToString & SEPDEC
+            IMP = Math.Round(IMP, 3, MidpointRounding.AwayFromZero)
 
             ' With no whole-unit discount the total is round(P + P*R/100 - D, 2) * Q, rounded
             ' again. For P=10, R=22, Q=3, D=0: 12.20 * 3 = 36.60.
