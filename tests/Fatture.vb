@@ -824,10 +824,10 @@ Public Class Fatture
     End Sub
 
     ' The shop's header (the company data) that the invoice forms ask for before they open.
-    Private Const DatiSocietari As String = "INSERT INTO DatiFatture (ID,Nome,Via,N,CAP,Citta,Stato,Piva,CF,Reg,Logo) VALUES (0,'Ottica Prova','Via Dante','3','20100','Milano','Italia','01234567890','01234567890','','');"
+    Friend Const DatiSocietari As String = "INSERT INTO DatiFatture (ID,Nome,Via,N,CAP,Citta,Stato,Piva,CF,Reg,Logo) VALUES (0,'Ottica Prova','Via Dante','3','20100','Milano','Italia','01234567890','01234567890','','');"
 
-    Private Const DueClienti As String = "INSERT INTO Anagrafica (RagioneSociale,Cognome,Nome,CodiceFiscale) VALUES ('','Rossi','Mario','RSSMRA'),('','Verdi','Anna','VRDNNA');"
-    Private Const Tabelle As String = "INSERT INTO Pagamento (Nome) VALUES ('Contanti'),('Bonifico');INSERT INTO Misura (Nome) VALUES ('pz');"
+    Friend Const DueClienti As String = "INSERT INTO Anagrafica (RagioneSociale,Cognome,Nome,CodiceFiscale) VALUES ('','Rossi','Mario','RSSMRA'),('','Verdi','Anna','VRDNNA');"
+    Friend Const Tabelle As String = "INSERT INTO Pagamento (Nome) VALUES ('Contanti'),('Bonifico');INSERT INTO Misura (Nome) VALUES ('pz');"
 
     ' Invoice 1 of 10 March 2025 to the second client, one row, as Emetti Fattura writes it.
     Private Const UnaFattura As String = "INSERT INTO Fatture (Numero,Giorno,Mese,Anno,Pagamento,ST,SIN,SIM,ARTIVA,Numerazione,IPC,MarchioCE) VALUES (1,10,3,2025,'Contanti','0,00','0,00','0,00','',' ',0,'SI');" &
@@ -847,7 +847,7 @@ Public Class Fatture
         "INSERT INTO ContenutoFatturaR (Fattura,Descrizione,Un,Quantità,PrezzoUni,AliquotaIVA,Sconto,CODICE,Prez3) VALUES (1,'Lenti','pz',5,40,0.22,0,'',40);"
 
     ' Receipt 1 of 10 March 2025 to the second client, one row, as Emetti Ricevuta Fiscale writes it.
-    Private Const UnaRicevuta As String = "INSERT INTO RicevuteFiscali (Numero,Giorno,Mese,Anno,Pagamento,ST,SIN,SIM,ARTIVA) VALUES (1,10,3,2025,'Contanti','0,00','0,00','0,00','');" &
+    Friend Const UnaRicevuta As String = "INSERT INTO RicevuteFiscali (Numero,Giorno,Mese,Anno,Pagamento,ST,SIN,SIM,ARTIVA) VALUES (1,10,3,2025,'Contanti','0,00','0,00','0,00','');" &
         "INSERT INTO IntestazioneRicevutaFiscale (Fattura,Nome,Via,N,CAP,Citta,Stato,Piva,CF,Reg,Logo) VALUES (1,'Ottica Prova','Via Dante','3','20100','Milano','Italia','01234567890','01234567890','','');" &
         "INSERT INTO IvaRicFisc (IDFattura,IVA1,IVA2,IVA3,IVA4) VALUES (1,0,4,10,22);" &
         "INSERT INTO ClienteRicevutaFiscale (Fattura,RagSociale,Cognome,Nome,Via,N,CAP,Città,Piva,CF,Stato,Provincia,Intestazione) VALUES (1,'','Verdi','Anna','','','','','','VRDNNA','','','CN');" &
@@ -856,7 +856,7 @@ Public Class Fatture
 
     ' The data put in the storage of the test (MariaDB, after the switch, when remoto), then the job's
     ' form opened from its menu item (its z twin when remoto), the messages until then forgotten.
-    Private Shared Function ApriLavoro(ByVal principale As Form, ByVal remoto As Boolean, ByVal messaggi As List(Of String), ByVal dati As String, ByVal voce As String, ByVal nome As String) As Form
+    Friend Shared Function ApriLavoro(ByVal principale As Form, ByVal remoto As Boolean, ByVal messaggi As List(Of String), ByVal dati As String, ByVal voce As String, ByVal nome As String) As Form
         If remoto Then PassaAMySql(principale)
         EseguiSu(remoto, dati)
         messaggi.Clear()
@@ -867,37 +867,37 @@ Public Class Fatture
     End Function
 
     ' Document 1 of March 2025 picked by its year, month and number.
-    Private Shared Sub ScegliDocumento(ByVal form As Form)
+    Friend Shared Sub ScegliDocumento(ByVal form As Form)
         Scegli(form, "ComboBox1", "2025")
         Scegli(form, "ComboBox9", "3")
         Scegli(form, "ComboBox7", "1")
     End Sub
 
     ' The job wrote nothing in the program's Error.log.
-    Private Shared Sub NessunErrore()
+    Friend Shared Sub NessunErrore()
         Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
     End Sub
 
     ' An item of a list of the form picked by its text.
-    Private Shared Sub Scegli(ByVal form As Form, ByVal lista As String, ByVal voce As String)
+    Friend Shared Sub Scegli(ByVal form As Form, ByVal lista As String, ByVal voce As String)
         Dim combo As ComboBox = Casella(form, lista)
         combo.SelectedIndex = combo.Items.Cast(Of Object).ToList().FindIndex(Function(o) o.ToString() = voce)
         Assert.GreaterOrEqual(combo.SelectedIndex, 0, lista & ": " & voce)
     End Sub
 
     ' A button of the form pressed, as its user presses it.
-    Private Shared Sub Clic(ByVal form As Form, ByVal pulsante As String)
+    Friend Shared Sub Clic(ByVal form As Form, ByVal pulsante As String)
         CType(Casella(form, pulsante), Button).PerformClick()
     End Sub
 
     ' A protected member of a control (OnCellClick ...) called as the screen calls it.
-    Private Shared Sub Invoca(ByVal controllo As Object, ByVal metodo As String, ByVal argomento As Object)
+    Friend Shared Sub Invoca(ByVal controllo As Object, ByVal metodo As String, ByVal argomento As Object)
         controllo.GetType().GetMethod(metodo, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(controllo, New Object() {argomento})
     End Sub
 
     ' A document row typed in the row fields (the first unit, quantity, description, price, VAT rate, discount), the
     ' helper button pressed when one is given (Ricava IVA, Calcola %), then Inserisci riga.
-    Private Shared Sub Riga(ByVal form As Form, ByVal quantita As String, ByVal descrizione As String, ByVal prezzo As String, ByVal iva As String, ByVal sconto As String, Optional ByVal aiuto As String = "")
+    Friend Shared Sub Riga(ByVal form As Form, ByVal quantita As String, ByVal descrizione As String, ByVal prezzo As String, ByVal iva As String, ByVal sconto As String, Optional ByVal aiuto As String = "")
         CType(Casella(form, "ComboBox2"), ComboBox).SelectedIndex = 0
         Casella(form, "TextBox10").Text = quantita
         Casella(form, "TextBox11").Text = descrizione
@@ -940,7 +940,7 @@ Public Class Fatture
 
     ' A query's rows as sqlite3 prints them (columns joined by |, rows by a line feed), on the Access
     ' file or, remoto, on MariaDB.
-    Private Shared Function Leggi(ByVal remoto As Boolean, ByVal sql As String) As String
+    Friend Shared Function Leggi(ByVal remoto As Boolean, ByVal sql As String) As String
         If Not remoto Then Return Sqlite("Database.mdb", sql)
         Dim righe As New List(Of String)
         Using cn As New MySqlConnection(Server)
