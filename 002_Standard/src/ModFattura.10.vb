@@ -67,7 +67,9 @@ Partial Public Class ModFattura
         ' below the logo. Otherwise it is printed in large type at the top of the page.
         Logo = CStr(dr(10))
         If IO.File.Exists(Logo) Then
-            e.Graphics.DrawImage(Image.FromFile(Logo), 40, 10, 200, 100)
+            Dim LogoImg As Image = Image.FromFile(Logo)
+            e.Graphics.DrawImage(LogoImg, 40, 10, 200, 100)
+            LogoImg.Dispose()
             Add = (dr(1).ToString)
             e.Graphics.DrawString(Add, font5, Brushes.Black, 40, 111)
             Add = dr(2).ToString & "   N° " & dr(3).ToString
@@ -325,7 +327,7 @@ Partial Public Class ModFattura
                     ' summed. A value with no comma gets ",00" appended and no shift, so 12 prints
                     ' as 12,00.
                     If UBound(Microsoft.VisualBasic.Split(IVA1tot, ",")) = 1 Then
-                        If IMPOstr.LastIndexOf(",") = IMPOstr.Length - 2 Then
+                        If IVA1tot.ToString.LastIndexOf(",") = IVA1tot.ToString.Length - 2 Then
                             Rx = 10 : Add = "0"
                         Else
                             If IMPOstr.LastIndexOf(",") = IMPOstr.Length - 1 Then
@@ -353,7 +355,7 @@ Partial Public Class ModFattura
                     IVAPstr = (TotC1).ToString.Substring(0, (TotC1).ToString.IndexOf(",") + 2)
 
                     If UBound(Microsoft.VisualBasic.Split(TotC1, ",")) = 1 Then
-                        If IVAPstr.LastIndexOf(",") = IVAPstr.Length - 2 Then
+                        If TotC1.ToString.LastIndexOf(",") = TotC1.ToString.Length - 2 Then
                             Rx = 10 : Add = "0"
                         Else
                             If IVAPstr.LastIndexOf(",") = IVAPstr.Length - 1 Then
@@ -374,7 +376,7 @@ Partial Public Class ModFattura
                     DBstr = (IVA2tot).ToString.Substring(0, (IVA2tot).ToString.IndexOf(",") + 2)
 
                     If UBound(Microsoft.VisualBasic.Split(IVA2tot, ",")) = 1 Then
-                        If DBstr.LastIndexOf(",") = DBstr.Length - 2 Then
+                        If IVA2tot.ToString.LastIndexOf(",") = IVA2tot.ToString.Length - 2 Then
                             Rx = 10 : Add = "0"
                         Else
                             If DBstr.LastIndexOf(",") = DBstr.Length - 1 Then
@@ -399,7 +401,7 @@ Partial Public Class ModFattura
 
 
                     If UBound(Microsoft.VisualBasic.Split(TotC2, ",")) = 1 Then
-                        If IVAPstr.LastIndexOf(",") = IVAPstr.Length - 2 Then
+                        If TotC2.ToString.LastIndexOf(",") = TotC2.ToString.Length - 2 Then
                             Rx = 10 : Add = "0"
                         Else
                             If IVAPstr.LastIndexOf(",") = IVAPstr.Length - 1 Then
@@ -417,7 +419,7 @@ Partial Public Class ModFattura
                     'inizio iva 3
                     IMPOstr = ((IVA3tot).ToString.Substring(0, (IVA3tot).ToString.IndexOf(",") + 2))
                     If UBound(Microsoft.VisualBasic.Split(IVA3tot, ",")) = 1 Then
-                        If IMPOstr.LastIndexOf(",") = IMPOstr.Length - 2 Then
+                        If IVA3tot.ToString.LastIndexOf(",") = IVA3tot.ToString.Length - 2 Then
                             Rx = 10 : Add = "0"
                         Else
                             If IMPOstr.LastIndexOf(",") = IMPOstr.Length - 1 Then
@@ -440,7 +442,7 @@ Partial Public Class ModFattura
 
                     IVAPstr = ((TotC3).ToString.Substring(0, (TotC3).ToString.IndexOf(",") + 2))
                     If UBound(Microsoft.VisualBasic.Split(TotC3, ",")) = 1 Then
-                        If IVAPstr.LastIndexOf(",") = IVAPstr.Length - 2 Then
+                        If TotC3.ToString.LastIndexOf(",") = TotC3.ToString.Length - 2 Then
                             Rx = 10 : Add = "0"
                         Else
                             If IVAPstr.LastIndexOf(",") = IVAPstr.Length - 1 Then
@@ -458,7 +460,7 @@ Partial Public Class ModFattura
                     'inizio IVA 4
                     DBstr = ((IVA4tot).ToString.Substring(0, (IVA4tot).ToString.IndexOf(",") + 2))
                     If UBound(Microsoft.VisualBasic.Split(DBstr, ",")) = 1 Then
-                        If DBstr.LastIndexOf(",") = DBstr.Length - 2 Then
+                        If IVA4tot.ToString.LastIndexOf(",") = IVA4tot.ToString.Length - 2 Then
                             Rx = 10 : Add = "0"
                         Else
                             If DBstr.LastIndexOf(",") = DBstr.Length - 1 Then
@@ -483,7 +485,7 @@ Partial Public Class ModFattura
                     IVAPstr = ((TotC4).ToString.Substring(0, (TotC4).ToString.IndexOf(",") + 2))
 
                     If UBound(Microsoft.VisualBasic.Split(TotC4, ",")) = 1 Then
-                        If IVAPstr.LastIndexOf(",") = IVAPstr.Length - 2 Then
+                        If TotC4.ToString.LastIndexOf(",") = TotC4.ToString.Length - 2 Then
                             Rx = 10 : Add = "0"
                         Else
                             If IVAPstr.LastIndexOf(",") = IVAPstr.Length - 1 Then
@@ -509,7 +511,7 @@ Partial Public Class ModFattura
             DBstr = ((Tot).ToString.Substring(0, (Tot).ToString.IndexOf(",") + 2))
             If UBound(Microsoft.VisualBasic.Split(Tot, ",")) = 1 Then
 
-                If DBstr.LastIndexOf(",") = DBstr.Length - 2 Then
+                If Tot.ToString.LastIndexOf(",") = Tot.ToString.Length - 2 Then
                     Rx = 10 : Add = "0"
                 Else
                     If DBstr.LastIndexOf(",") = DBstr.Length - 1 Then
@@ -529,7 +531,7 @@ Partial Public Class ModFattura
             IMPOstr = ((Imponibile).ToString.Substring(0, (Imponibile).ToString.IndexOf(",") + 2))
 
             If UBound(Microsoft.VisualBasic.Split(Imponibile, ",")) = 1 Then
-                If IMPOstr.LastIndexOf(",") = IMPOstr.Length - 2 Then
+                If Imponibile.ToString.LastIndexOf(",") = Imponibile.ToString.Length - 2 Then
                     Rx = 10 : Add = "0"
                 Else
                     If IMPOstr.LastIndexOf(",") = IMPOstr.Length - 1 Then
@@ -553,7 +555,7 @@ Partial Public Class ModFattura
             IVAPstr = ((DOUBLEdb).ToString.Substring(0, (DOUBLEdb).ToString.IndexOf(",") + 2))
 
             If UBound(Microsoft.VisualBasic.Split(DOUBLEdb, ",")) = 1 Then
-                If IVAPstr.LastIndexOf(",") = IVAPstr.Length - 2 Then
+                If DOUBLEdb.ToString.LastIndexOf(",") = DOUBLEdb.ToString.Length - 2 Then
                     Rx = 10 : Add = "0"
                 Else
                     If IVAPstr.LastIndexOf(",") = IVAPstr.Length - 1 Then
@@ -576,7 +578,7 @@ Partial Public Class ModFattura
 
 
             If UBound(Microsoft.VisualBasic.Split(ivap, ",")) = 1 Then
-                If IVAPstr.LastIndexOf(",") = IVAPstr.Length - 2 Then
+                If ivap.ToString.LastIndexOf(",") = ivap.ToString.Length - 2 Then
                     Rx = 10 : Add = "0"
                 Else
                     If IVAPstr.LastIndexOf(",") = IVAPstr.Length - 1 Then
