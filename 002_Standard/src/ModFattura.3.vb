@@ -75,7 +75,9 @@ Partial Public Class ModFattura
         ' When the logo file exists, the letterhead goes under it in small bold. Otherwise the
         ' letterhead is printed alone in larger bold at the top.
         If File.Exists(filename) Then
-            e.Graphics.DrawImage(Image.FromFile(filename), 40, 10, 200, 100)
+            Dim LogoImg As Image = Image.FromFile(filename)
+            e.Graphics.DrawImage(LogoImg, 40, 10, 200, 100)
+            LogoImg.Dispose()
 
             Item = dtrRead(1).ToString
             e.Graphics.DrawString(Item, font7b, Brushes.Black, 40, 111)
@@ -236,7 +238,7 @@ Partial Public Class ModFattura
                 ' = 355, the fourth slot.
                 e.Graphics.DrawString(DataGridView1.Rows(RigaI).Cells(2).Value, Font1, Brushes.Black, 40, 280 + (X * 25) - ((NumPagParziale - 1) * RigheAssegnatePerPagina * 25))
 
-                If DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length < INC + 1 Then
+                If DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length < INC Then
 
                     e.Graphics.DrawString(DataGridView1.Rows(RigaI).Cells(3).Value, Font1, Brushes.Black, 148, 280 + (X * 25) - ((NumPagParziale - 1) * RigheAssegnatePerPagina * 25))
 
@@ -271,9 +273,9 @@ Partial Public Class ModFattura
                 Else
                     Dim righeOcc, RES As Integer
                     ' This line count must match the one used for paging at the end of the method,
-                    ' where 7 * 5 + 1 is the same 36 as INC + 1. A description of 80 characters
-                    ' takes Int(80 / 36) + 1 = 3 lines.
-                    righeOcc = Int(DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length / (INC + 1)) + 1
+                    ' where 7 * 5 is the same 35 as INC. A description of 80 characters
+                    ' takes Int(80 / 35) + 1 = 3 lines.
+                    righeOcc = Int(DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length / INC) + 1
                     RES = 0
                     ' Each chunk holds INC characters, and only the last chunk holds the
                     ' remainder. For 80 characters the chunks are 0-34 and 35-69, then RES = 80 -
@@ -698,7 +700,7 @@ Partial Public Class ModFattura
             'calcolo le pagine necessarie a stampare le righe di descrizione
             NumeroRighe = 0
             For I = 0 To DataGridView1.Rows.Count - 1
-                NumeroRighe = NumeroRighe + (Int(DataGridView1.Rows(I).Cells(3).Value.ToString.Length / (7 * 5 + 1))) + 1
+                NumeroRighe = NumeroRighe + (Int(DataGridView1.Rows(I).Cells(3).Value.ToString.Length / (7 * 5))) + 1
             Next
 
             ' This rounds the page count up. 40 lines at 20 per page give Int(1 + 2 - 0,01) = 2,
