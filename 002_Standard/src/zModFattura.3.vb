@@ -57,7 +57,9 @@ Partial Public Class zModFattura
         ' With a logo on disk, the letterhead prints in small type beneath it. Otherwise the same
         ' lines print in bold at the top left.
         If System.IO.File.Exists(pathIMG) Then
-            e.Graphics.DrawImage(Image.FromFile(pathIMG), 40, 10, 200, 100)
+            Dim ImgLogo As Image = Image.FromFile(pathIMG)
+            e.Graphics.DrawImage(ImgLogo, 40, 10, 200, 100)
+            ImgLogo.Dispose()
 
             Linea = Dr(1).ToString
             e.Graphics.DrawString(Linea, FontMiniPage, Brushes.Black, 40, 111)
@@ -230,9 +232,9 @@ Partial Public Class zModFattura
                     RIGHEfatte = RIGHEfatte + 1
                 Else
                     Dim y3 As Integer, x2 As Integer, Y2 As Integer
-                    ' Lines needed is Int(length / 36) + 1. For 80 characters that is 3 pieces:
+                    ' Lines needed is Int(length / 35) + 1. For 80 characters that is 3 pieces:
                     ' 35, 35 and 10.
-                    y3 = Int(DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length / 36) + 1
+                    y3 = Int(DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length / 35) + 1
                     x2 = 0
                     For Y2 = 0 To y3 - 1
                         If DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length > (Y2 + 1) * 35 Then
@@ -653,6 +655,9 @@ Partial Public Class zModFattura
 ' logged.
 ERR_PrintDocument1_PrintPage:
         If Err.Number <> 0 Then
+            If DrID IsNot Nothing AndAlso Not DrID.IsClosed Then DrID.Close()
+            If Dr IsNot Nothing AndAlso Not Dr.IsClosed Then Dr.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbNewLine & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim File As String
             File = Application.StartupPath & "\Error.log"
