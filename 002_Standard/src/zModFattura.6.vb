@@ -109,9 +109,12 @@ Partial Public Class zModFattura
         objcmdL1.Parameters.AddWithValue("@Anno", ComboBox1.Text)
         objcmdL1.Parameters.AddWithValue("@Numerazione", ComboBox10.Text)
         drL = objcmdL1.ExecuteReader
-        drL.Read()
-        ID_Contatto = drL.Item(0)
-        drL.Close()
+        Try
+            drL.Read()
+            ID_Contatto = drL.Item(0)
+        Finally
+            drL.Close()
+        End Try
 
         ' When TextBox1 is empty, GIORNO keeps the value it already had. Non-numeric text fails
         ' when it is converted to Int32.
