@@ -124,6 +124,9 @@ Partial Public Class zModFattura
         End If
         Exit Sub
 errore:
+        If objConnection.State = ConnectionState.Open Then
+            objConnection.Close()
+        End If
         If Err.Number Then
             MsgBox("Unexpected error" + Err.Number.ToString + " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim percorso As String = Application.StartupPath & "\Error.log"
@@ -297,6 +300,9 @@ errore:
         End If
         Exit Sub
 errore:
+        If objConnection.State = ConnectionState.Open Then
+            objConnection.Close()
+        End If
         If Err.Number Then
             MsgBox("Unexpected error" + Err.Number.ToString + " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim percorso As String = Application.StartupPath & "\Error.log"
@@ -408,6 +414,7 @@ errore:
     ''' gives 100. With 10 at 22%, the result 8,19672 is shown as 8,197.
     ''' </summary>
     Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
+        If Not IsNumeric(TextBox12.Text) Or Not IsNumeric(ComboBox3.Text) Then Exit Sub
 
         Dim TotalerigaIVAess As Double = TextBox12.Text 'parto con IVA 
         Dim Aliquota As Integer
@@ -430,14 +437,14 @@ errore:
     Private Sub TextBox1_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox1.TextChanged
         ' Caps the day at 30 for April, June, September and November. February is capped at 29 in
         ' every year, and every other month at 31.
-        If (ComboBox9.Text = 11 Or ComboBox9.Text = 9 Or ComboBox9.Text = 4 Or ComboBox9.Text = 6) And TextBox1.Text <> "" Then
+        If (Val(ComboBox9.Text) = 11 Or Val(ComboBox9.Text) = 9 Or Val(ComboBox9.Text) = 4 Or Val(ComboBox9.Text) = 6) And TextBox1.Text <> "" Then
             If TextBox1.Text > 30 Then
                 ' Setting Text raises TextChanged again. The second pass finds the value within
                 ' range and changes nothing.
                 TextBox1.Text = "30"
             End If
         ElseIf Not TextBox1.Text = "" Then
-            If ComboBox9.Text = 2 Then
+            If Val(ComboBox9.Text) = 2 Then
                 If Int(TextBox1.Text) > 29 Then
                     TextBox1.Text = "29"
                 End If
