@@ -344,7 +344,7 @@ L0:
         Dim importounitario As Double
         Dim quantita As Double
         importounitario = TextBox14.Text
-        quantita = TextBox12.Text
+        quantita = 1D * TextBox10.Text * TextBox12.Text
         If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" Then
             If (importounitario <= quantita) Or (quantita < 0) Then
                 Button5.Enabled = True
