@@ -94,8 +94,8 @@ ErrHandler:
         DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(5).Value = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(1).Value * DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(4).Value
         Dim totrigasenzaiva As Double = CDbl(DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(5).Value - DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value)
         Dim impbene As Double
-        ' Int truncates, so a discount below 1 follows the branch for no discount.
-        If Int(TextBox14.Text) <> 0 Then
+        ' Any discount other than zero, including one below 1, takes this branch.
+        If CDbl(TextBox14.Text) <> 0 Then
             Dim unita, qnt As Double
             Dim impivabene As Object
             Dim iva As Integer
@@ -112,7 +112,7 @@ ErrHandler:
             DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(8).Value = impivabene
         Else
             Double.TryParse(TextBox12.Text, arti)
-            arti = (Math.Round(arti, 3, MidpointRounding.AwayFromZero)).ToString & zeri
+            arti = Math.Round(arti, 3, MidpointRounding.AwayFromZero)
             ' Without a discount the line total is the price plus VAT, minus cell 7, rounded,
             ' times the quantity and rounded again. With price 10, VAT 22 and quantity 2: 12,2 × 2
             ' = 24,40.
@@ -231,7 +231,16 @@ ErrHandler:
     Private Sub controlloartiva()
         Dim a As Integer = 0
         ' Exit For stops at the first row with rate "0", so ARTIVA is 1 whenever any row has zero
-        ' VAT. Otherwise the state comes from the last row. With an empty grid nothing changes.
+        ' VAT. Otherwise the state comes from the last row. With an empty grid the state is reset
+        ' to not exempt.
+        If DataGridView1.RowCount = 0 Then
+            ARTIVA = 0
+            ComboBox6.Enabled = True
+            ComboBox6.Visible = False
+            TextBox13.Visible = False
+            Label17.Visible = False
+            Label18.Visible = False
+        End If
         For a = 0 To DataGridView1.RowCount - 1
             If DataGridView1.Rows(a).Cells(6).Value = "0" Then
                 ARTIVA = 1
