@@ -256,9 +256,9 @@ errore:
         DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(1).Value * DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(4).Value
         valoreprovvisioriosconto = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value
 
-        ' Int truncates, so a value below 1 in TextBox14 (for example 0,50) takes the second
-        ' branch.
-        If Int(TextBox14.Text) <> 0 Then
+        ' Any value other than zero in TextBox14, including one below 1 (for example 0,50),
+        ' takes this branch.
+        If CDbl(TextBox14.Text) <> 0 Then
             impunitario = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(9).Value
             arroivafinale = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value
             impfinale = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(1).Value
@@ -272,7 +272,7 @@ errore:
             DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(8).Value = imponibilennfinale
         Else
             Double.TryParse(TextBox12.Text, IMPONIBILE)
-            IMPONIBILE = Math.Round(IMPONIBILE, 3, MidpointRounding.AwayFromZero).ToString() & ZEROS
+            IMPONIBILE = Math.Round(IMPONIBILE, 3, MidpointRounding.AwayFromZero)
             ' Rounding to 2 decimals happens before multiplying by quantity. Example: 10 + 10 ×
             ' 22/100 − 0 = 12,2, then × 2 = 24,4.
             DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(8).Value = Math.Round(((IMPONIBILE + DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(9).Value * (DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(6).Value / 100)) - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value), 2, MidpointRounding.AwayFromZero) * DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(1).Value
