@@ -429,6 +429,7 @@ errHand:
     End Sub
 
     Private Sub Button4_Click(sender As System.Object, e As System.EventArgs) Handles Button4.Click
+        If Not IsNumeric(TextBox12.Text) Or Not IsNumeric(ComboBox3.Text) Then Exit Sub
         Dim prezzo As Double
         Dim codiva As String
         Dim aliq As Integer
@@ -454,13 +455,13 @@ errHand:
 
     Private Sub TextBox1_TextChanged(sender As Object, e As System.EventArgs) Handles TextBox1.TextChanged
         ' Limits the day to the month in ComboBox9: 30 for April, June, September and November, 29
-        ' for February in every year, and 31 otherwise. ComboBox9 must hold a number, because CDbl
-        ' raises on empty text.
-        If (CDbl(ComboBox9.Text) = 11 Or CDbl(ComboBox9.Text) = 9 Or CDbl(ComboBox9.Text) = 4 Or CDbl(ComboBox9.Text) = 6) And TextBox1.Text <> "" Then
+        ' for February in every year, and 31 otherwise. A ComboBox9 text that is not a number
+        ' counts as 0.
+        If (Val(ComboBox9.Text) = 11 Or Val(ComboBox9.Text) = 9 Or Val(ComboBox9.Text) = 4 Or Val(ComboBox9.Text) = 6) And TextBox1.Text <> "" Then
             If CDbl(TextBox1.Text) > 30 Then TextBox1.Text = "30"
         Else
             If TextBox1.Text <> "" Then
-                If CDbl(ComboBox9.Text) = 2 Then
+                If Val(ComboBox9.Text) = 2 Then
                     If Int(TextBox1.Text) > 29 Then TextBox1.Text = "29"
                 Else
                     If CDbl(TextBox1.Text) > 31 Then TextBox1.Text = "31"
