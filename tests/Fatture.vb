@@ -830,7 +830,7 @@ Public Class Fatture
     Friend Const Tabelle As String = "INSERT INTO Pagamento (Nome) VALUES ('Contanti'),('Bonifico');INSERT INTO Misura (Nome) VALUES ('pz');"
 
     ' Invoice 1 of 10 March 2025 to the second client, one row, as Emetti Fattura writes it.
-    Private Const UnaFattura As String = "INSERT INTO Fatture (Numero,Giorno,Mese,Anno,Pagamento,ST,SIN,SIM,ARTIVA,Numerazione,IPC,MarchioCE) VALUES (1,10,3,2025,'Contanti','0,00','0,00','0,00','',' ',0,'SI');" &
+    Friend Const UnaFattura As String = "INSERT INTO Fatture (Numero,Giorno,Mese,Anno,Pagamento,ST,SIN,SIM,ARTIVA,Numerazione,IPC,MarchioCE) VALUES (1,10,3,2025,'Contanti','0,00','0,00','0,00','',' ',0,'SI');" &
         "INSERT INTO IntestazioneFattura (Fattura,Nome,Via,N,CAP,Citta,Stato,Piva,CF,Reg,Logo) VALUES (1,'Ottica Prova','Via Dante','3','20100','Milano','Italia','01234567890','01234567890','','');" &
         "INSERT INTO IvaFatture (IDFattura,IVA1,IVA2,IVA3,IVA4) VALUES (1,0,4,10,22);" &
         "INSERT INTO ClienteFattura (Fattura,RagSociale,Cognome,Nome,Via,N,CAP,Città,Piva,CF,Stato,Provincia,Intestazione) VALUES (1,'','Verdi','Anna','','','','','','VRDNNA','','','CN');" &
