@@ -139,9 +139,9 @@ Partial Class zModFatturaR
 
                 Else
                     ' This is the number of 35-character pieces. A 50-character description gives
-                    ' Int(50/36) + 1 = 2, printed as characters 0-34 and then 35-49 on the next
+                    ' Int(50/35) + 1 = 2, printed as characters 0-34 and then 35-49 on the next
                     ' line.
-                    ValoreCalcolatoR = Int(DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length / 36) + 1
+                    ValoreCalcolatoR = Int(DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length / 35) + 1
                     Acapo = 0
                     For f = 0 To ValoreCalcolatoR - 1
                         If DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length > (f + 1) * 35 Then
@@ -520,7 +520,7 @@ Partial Class zModFatturaR
             e.HasMorePages = True 'CONCATENA UN PAGINA DELLO STESSO LOTTO
             NumPagParziale = NumPagParziale + 1
         End If
-        ' The connection is closed here only when the page finishes without an error.
+        ' The connection is closed here when the page finishes without an error.
         If objConnection.State = ConnectionState.Open Then
             objConnection.Close()
         End If
@@ -531,6 +531,10 @@ L0:
             ' Err.Erl reports 0 unless lines carry numeric labels. Each entry is appended to
             ' Error.log in the application folder.
             File.AppendAllText(Application.StartupPath & "\Error.log", Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - " & "Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
+            If dbrID IsNot Nothing Then dbrID.Close()
+            If dbrCOMVett IsNot Nothing Then dbrCOMVett.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
         End If
+        fntX.Dispose() : fnt.Dispose() : fntG.Dispose() : fntS.Dispose() : fntB.Dispose() : fntC.Dispose()
     End Sub
 End Class
