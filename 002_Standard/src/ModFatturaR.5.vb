@@ -116,12 +116,11 @@ errore:
         Dim totimponibilepreSconto As Double = (DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(5).Value) - (DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value)
 
         'Sconto unit 
-        If Int(TextBox14.Text) <> 0 Then
+        If CDbl(TextBox14.Text) <> 0 Then
             'precprasconto senza iva 
             Dim preciano As Double = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(9).Value
-            ' This branch runs only when the integer part of the discount is non-zero, so a
-            ' discount such as 0,50 takes the Else path. Quantity must be non-zero, because sconto
-            ' / qta is a Double division.
+            ' This branch runs for any non-zero discount, including one below 1 such as 0,50.
+            ' Quantity must be non-zero, because sconto / qta is a Double division.
             Dim sconto As Double = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value
             Dim qta As Double = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(1).Value
             Dim ivaTMP As Integer = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(6).Value
