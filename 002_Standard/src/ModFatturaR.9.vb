@@ -40,6 +40,10 @@ Partial Public Class ModFatturaR
             contatore = FIVA4
         End If
 
+        ' The deduction is converted before any total or cell is changed, so non-numeric text
+        ' jumps to Err_ with the row and totals left as they were.
+        Dim ritenutariga As Double : ritenutariga = 1 * TextBox14.Text
+
         ' These subtractions must run before the row is overwritten below, because they take the
         ' old taxable amount, discount and line total out of the totals. An error after this point
         ' leaves them subtracted while the row keeps its old values.
@@ -93,8 +97,8 @@ Partial Public Class ModFatturaR
 
         appoTotaleimponibile = CDbl(DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value - (DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value))
 
-        ' Int truncates, so a discount below 1, such as 0,50, takes the no-discount branch.
-        If Int(TextBox14.Text) <> 0 Then
+        ' Any non-zero discount, including one below 1 such as 0,50, takes the discount branch.
+        If CDbl(TextBox14.Text) <> 0 Then
             Dim applosh As Double
             Dim unitarioloses As Double
             Dim stocazzo As Integer
@@ -117,7 +121,7 @@ Partial Public Class ModFatturaR
         Else
 
             Double.TryParse(TextBox12.Text, NumeroNuovoPrezzoIvato)
-            NumeroNuovoPrezzoIvato = CDbl(Math.Round(NumeroNuovoPrezzoIvato, 3, MidpointRounding.AwayFromZero).ToString & arrivo)
+            NumeroNuovoPrezzoIvato = Math.Round(NumeroNuovoPrezzoIvato, 3, MidpointRounding.AwayFromZero)
             ' The line total is worked out per unit, rounded, then multiplied by the quantity.
             ' Price 50, rate 22, quantity 3: (50 + 11) * 3 = 183.
             DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(8).Value = Math.Round(Math.Round(NumeroNuovoPrezzoIvato + DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(9).Value * (DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(6).Value / 100) - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value, 2, MidpointRounding.AwayFromZero) * DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(1).Value, 2, MidpointRounding.AwayFromZero)
