@@ -329,8 +329,8 @@ L0:
         Dim Totsco As Double
         Totsco = CDbl(TextBox14.Text)
         Dim valuta As Double
-        ' Here valuta is the unit price alone, without the quantity.
-        valuta = CDbl(TextBox12.Text)
+        ' Here valuta is the unit price times the quantity.
+        valuta = CDbl(TextBox12.Text) * 1 * CDbl(TextBox10.Text)
         If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" Then
             If Not Totsco > valuta Or valuta < 0 Then
                 Button5.Enabled = True
