@@ -837,10 +837,10 @@ Public Class Fatture
         "INSERT INTO ContenutoFattura (Fattura,Descrizione,Un,Quantità,PrezzoUni,AliquotaIVA,Sconto,CODICE,Prez3) VALUES (1,'Montatura','pz',2,100,0.22,0,'',100);" &
         "INSERT INTO Table01 (CampoA1,CampoA2) VALUES ('1','');"
 
-    Private Const DueFornitori As String = "INSERT INTO Fornitori (RagioneSociale,Cognome,Nome,Piva) VALUES ('Lenti Srl','','','01111111111'),('Montature Spa','','','02222222222');"
+    Friend Const DueFornitori As String = "INSERT INTO Fornitori (RagioneSociale,Cognome,Nome,Piva) VALUES ('Lenti Srl','','','01111111111'),('Montature Spa','','','02222222222');"
 
     ' Received invoice 1 of 10 March 2025 from the first supplier, one row, as its forms write it.
-    Private Const UnaFatturaRicevuta As String = "INSERT INTO FattureR (Numero,Giorno,Mese,Anno,Pagamento,ST,SIN,SIM,ARTIVA,Numerazione,NumeroR,NumeroRBis) VALUES (1,10,3,2025,'Contanti','0,00','0,00','0,00','','',1,'77');" &
+    Friend Const UnaFatturaRicevuta As String = "INSERT INTO FattureR (Numero,Giorno,Mese,Anno,Pagamento,ST,SIN,SIM,ARTIVA,Numerazione,NumeroR,NumeroRBis) VALUES (1,10,3,2025,'Contanti','0,00','0,00','0,00','','',1,'77');" &
         "INSERT INTO IntestazioneFatturaR (Fattura,Nome,Via,N,CAP,Citta,Stato,Piva,CF,Reg,Logo) VALUES (1,'Ottica Prova','Via Dante','3','20100','Milano','Italia','01234567890','01234567890','','');" &
         "INSERT INTO IvaFattureR (IDFattura,IVA1,IVA2,IVA3,IVA4) VALUES (1,0,4,10,22);" &
         "INSERT INTO ClienteFatturaR (Fattura,RagSociale,Cognome,Nome,Via,N,CAP,Città,Piva,CF,Stato,Provincia,Intestazione) VALUES (1,'Lenti Srl','','','','','','','01111111111','','','','R');" &
