@@ -195,9 +195,9 @@ Partial Public Class ModFatturaR
                     e.Graphics.DrawString(DataGridView1.Rows(RigaI).Cells(5).Value & Zeri, F2, Brushes.Black, 700 - Int(DataGridView1.Rows(RigaI).Cells(5).Value.ToString.Length) * 5 + Spazio, 280 + y * 25 - (NumPagParziale - 1) * RigheAssegnatePerPagina * 25) ' importo
                     RIGHEfatte = RIGHEfatte + 1
                 Else
-                    ' Number of 35-character chunks for a long description. A 70-character text
-                    ' gives Int(70 / 36) + 1 = 2 chunks: 0-34 and 35-69.
-                    CaratteriP = Int(DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length / 36) + 1
+                    ' Number of 35-character chunks for a long description. A 71-character text
+                    ' gives Int(71 / 35) + 1 = 3 chunks: 0-34, 35-69 and 70.
+                    CaratteriP = Int(DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length / 35) + 1
                     Chek = 0
                     For ó As Integer = 0 To CaratteriP - 1
 
@@ -612,6 +612,7 @@ Err_:
         Else
             '-- ok no error --
         End If
+        F1.Dispose() : F2.Dispose() : F3.Dispose() : F4.Dispose() : F5.Dispose() : F6.Dispose()
     End Sub
 
 End Class
