@@ -517,6 +517,7 @@ Salva:
             ' absent.
             System.IO.File.AppendAllText(Application.StartupPath & "\Error.log", DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
         End If
+        Ft10.Dispose() : Ft12.Dispose() : Ft14b.Dispose() : Ft12b.Dispose() : Ft20.Dispose() : Ft7b.Dispose()
     End Sub
 
 End Class
