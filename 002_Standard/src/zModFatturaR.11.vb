@@ -101,6 +101,10 @@ Partial Public Class zModFatturaR
                     row = 2
                     colonnamerce = FIVA3
 
+                    ' Price and quantity are read before the totals change, so text that is
+                    ' not a number stops here and leaves the totals as they were.
+                    PU = DataGridView1.Rows(e).Cells(4).Value
+                    QTAU = DataGridView1.Rows(e).Cells(1).Value
                     ' The line's old amounts are taken out of the rate row and the grand totals
                     ' before the line is recalculated, and the new amounts are added back
                     ' afterwards. Without this step the line would be counted twice.
@@ -133,7 +137,7 @@ Partial Public Class zModFatturaR
                         ' With no discount, the VAT-inclusive unit price is rounded first and then
                         ' multiplied by the quantity. For example, 12.34 at 22% is 15.0548, which
                         ' rounds to 15.05, and 3 units give 45.15.
-                        DataGridView1.Rows(e).Cells(8).Value = Math.Round((DataGridView1.Rows(e).Cells(4).Value + DataGridView1.Rows(e).Cells(4).Value * (DataGridView1.Rows(e).Cells(6).Value / 100)) - DataGridView1.Rows(e).Cells(7).Value, 2, MidpointRounding.AwayFromZero) * DataGridView1.Rows(e).Cells(1).Value
+                        DataGridView1.Rows(e).Cells(8).Value = Math.Round(Math.Round((DataGridView1.Rows(e).Cells(4).Value + DataGridView1.Rows(e).Cells(4).Value * (DataGridView1.Rows(e).Cells(6).Value / 100)) - DataGridView1.Rows(e).Cells(7).Value, 2, MidpointRounding.AwayFromZero) * DataGridView1.Rows(e).Cells(1).Value, 2, MidpointRounding.AwayFromZero)
 
                     End If
                     DataGridView2.Rows(row).Cells(0).Value = (DataGridView2.Rows(row).Cells(0).Value + DataGridView1.Rows(e).Cells(5).Value) * 1
