@@ -444,7 +444,7 @@ Errore:
                     ' With no discount, the unit price plus VAT is rounded first and then
                     ' multiplied by the quantity. So price 0.333, quantity 3 and VAT 0 give 0.33 ×
                     ' 3 = 0.99, not the 1.00 that rounding the line total would give.
-                    DataGridView1.Rows(CiccioI).Cells(8).Value = Math.Round(((bbb + (bbb * (RM1 / 100))) - DataGridView1.Rows(CiccioI).Cells(7).Value), 2, MidpointRounding.AwayFromZero) * DataGridView1.Rows(CiccioI).Cells(1).Value
+                    DataGridView1.Rows(CiccioI).Cells(8).Value = Math.Round(Math.Round(((bbb + (bbb * (RM1 / 100))) - DataGridView1.Rows(CiccioI).Cells(7).Value), 2, MidpointRounding.AwayFromZero) * DataGridView1.Rows(CiccioI).Cells(1).Value, 2, MidpointRounding.AwayFromZero)
                 End If
 
                 Dim IVAPOS As Integer
