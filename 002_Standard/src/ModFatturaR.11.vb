@@ -104,6 +104,10 @@ Partial Public Class ModFatturaR
 
                     ANDIVA = FIVA3
 
+                    ' Price and quantity are read before the totals change, so text that is
+                    ' not a number stops here and leaves the totals as they were.
+                    Dim prezzoriga As Double = DataGridView1.Rows(aa).Cells(4).Value
+                    Dim quantitariga As Double = DataGridView1.Rows(aa).Cells(1).Value
                     ' Take this row's old net, VAT and gross off the totals before its rate
                     ' changes. They are added back from the new values below, so this must come
                     ' before cell 8 is recomputed.
@@ -152,7 +156,7 @@ Partial Public Class ModFatturaR
                         ' With no column 7 amount, the per-unit gross is rounded first and then
                         ' multiplied by column 1. Column 6 already holds FIVA3 here, so the new
                         ' rate is used.
-                        DataGridView1.Rows(aa).Cells(8).Value = Math.Round(((DataGridView1.Rows(aa).Cells(4).Value) + (DataGridView1.Rows(aa).Cells(4).Value * (DataGridView1.Rows(aa).Cells(6).Value / 100))) - DataGridView1.Rows(aa).Cells(7).Value, 2, MidpointRounding.AwayFromZero) * DataGridView1.Rows(aa).Cells(1).Value
+                        DataGridView1.Rows(aa).Cells(8).Value = Math.Round(Math.Round(((DataGridView1.Rows(aa).Cells(4).Value) + (DataGridView1.Rows(aa).Cells(4).Value * (DataGridView1.Rows(aa).Cells(6).Value / 100))) - DataGridView1.Rows(aa).Cells(7).Value, 2, MidpointRounding.AwayFromZero) * DataGridView1.Rows(aa).Cells(1).Value, 2, MidpointRounding.AwayFromZero)
 
                     End If
 
