@@ -29,6 +29,10 @@ Partial Public Class ModFatturaR
                     ' whatever rate it had before.
                     cai = 3
                     NUMAc = FIVA4
+                    ' Price and quantity are read before the totals change, so text that is
+                    ' not a number stops here and leaves the totals as they were.
+                    Dim prezzoriga As Double = DataGridView1.Rows(RD).Cells(4).Value
+                    Dim quantitariga As Double = DataGridView1.Rows(RD).Cells(1).Value
                     ' The row's old amounts must come out of the totals before cells 6 and 8
                     ' change, or the old VAT stays counted. Totals may already be strings like
                     ' "12,50" from an earlier row, and are converted back using the current
@@ -69,7 +73,7 @@ Partial Public Class ModFatturaR
                         ' line total is not rounded again. For example, 10,05 at 22% gives 12,261,
                         ' rounded to 12,26, times 3 = 36,78. Cell 6 already holds the new rate
                         ' here.
-                        DataGridView1.Rows(RD).Cells(8).Value = Math.Round(((DataGridView1.Rows(RD).Cells(4).Value + ((DataGridView1.Rows(RD).Cells(4).Value) * (DataGridView1.Rows(RD).Cells(6).Value / 100))) - DataGridView1.Rows(RD).Cells(7).Value), 2, MidpointRounding.AwayFromZero) * DataGridView1.Rows(RD).Cells(1).Value
+                        DataGridView1.Rows(RD).Cells(8).Value = Math.Round(Math.Round(((DataGridView1.Rows(RD).Cells(4).Value + ((DataGridView1.Rows(RD).Cells(4).Value) * (DataGridView1.Rows(RD).Cells(6).Value / 100))) - DataGridView1.Rows(RD).Cells(7).Value), 2, MidpointRounding.AwayFromZero) * DataGridView1.Rows(RD).Cells(1).Value, 2, MidpointRounding.AwayFromZero)
                     End If
                     ' Cell 5 is not recomputed, so column 0 of row 3 returns to its old sum apart
                     ' from the rounding done on subtraction.
