@@ -15,6 +15,7 @@ Partial Public Class ModFatturaR
     Friend WithEvents TextBox15 As System.Windows.Forms.TextBox
 
     Private Sub emettifattura()
+        On Error GoTo errore
         'Prima parte, intestazione
         Dim ALIQUOTA As Double
         Dim CMD As OleDbCommand
@@ -330,6 +331,7 @@ Partial Public Class ModFatturaR
         End If
         REAL2.Close()
 
+errore:
         If objConnection.State = ConnectionState.Open Then
             objConnection.Close()
         End If
