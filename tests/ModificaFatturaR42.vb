@@ -108,6 +108,43 @@ Public Class ModificaFatturaR42
         Fatture.NessunErrore()
     End Sub
 
+    ' ANTEPRIMA printed with the Plus module bought, in the layout that wraps a description over lines of
+    ' 35 characters: a 71-character description is printed down to its last character.
+    <Test>
+    Public Sub ModFatturaRStampaUnaDescrizioneDi71Caratteri()
+        StampaDescrizione(False)
+    End Sub
+
+    <Test>
+    Public Sub zModFatturaRStampaUnaDescrizioneDi71Caratteri()
+        StampaDescrizione(True)
+    End Sub
+
+    Private Shared Sub StampaDescrizione(ByVal remoto As Boolean)
+        Const descrizione As String = "Lenti progressive in policarbonato con trattamento per la luce blu e UV"
+        Dim testo As String
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Try
+            Dim fattura As String = Fatture.UnaFatturaRicevuta.Replace("(1,'Lenti','pz',5,40,0.22,0,'',40)", "(1,'" & descrizione & "','pz',1,12.34,0.22,0,'',12.34)")
+            Dim form As Form = Fatture.ApriLavoro(principale, remoto, messaggi, Fatture.DatiSocietari & Fatture.DueFornitori & Fatture.Tabelle & fattura, "ToolStripMenuItem13", "ModFatturaR")
+            form.Close()
+            Casella(principale, "TextBox7").Text = "SI"
+            Premi(principale, "ToolStripMenuItem13")
+            form = Modulo(If(remoto, "z", "") & "ModFatturaR")
+            Attendi(Function() form.Visible)
+            Fatture.ScegliDocumento(form)
+            Dim pdf As String() = StampaPdf(Sub() Clic(form, "Button7")) ' ANTEPRIMA, then its Stampa
+            Assert.GreaterOrEqual(pdf.Length, 1, "PDF")
+            testo = TestoPdf(pdf(0))
+            Assert.AreEqual(0, messaggi.Count, String.Join(" / ", messaggi))
+        Finally
+            Esci(principale)
+        End Try
+        Fatture.NessunErrore()
+        StringAssert.Contains(descrizione.Replace(" ", ""), Text.RegularExpressions.Regex.Replace(testo, "\s", ""))
+    End Sub
+
     ' The received invoice of Fatture.UnaFatturaRicevuta opened in Modifica Fattura Ricevuta.
     Private Shared Function Apri(ByVal principale As Form, ByVal remoto As Boolean, ByVal messaggi As List(Of String)) As Form
         Dim form As Form = Fatture.ApriLavoro(principale, remoto, messaggi, Fatture.DatiSocietari & Fatture.DueFornitori & Fatture.Tabelle & Fatture.UnaFatturaRicevuta, "ToolStripMenuItem13", "ModFatturaR")
