@@ -173,8 +173,8 @@ Partial Public Class VisualRicevutaFiscale
                 Else
                     Dim RR, z As Integer
                     ' Number of 35-character chunks. For example, a 50-character description gives
-                    ' Int(50/36 + 1) = 2: 35 characters, then 15.
-                    RR = Int(DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length / 36 + 1)
+                    ' Int(50/35 + 1) = 2: 35 characters, then 15.
+                    RR = Int(DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length / 35 + 1)
                     z = 0
                     For t = 0 To RR - 1
                         If DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length > (t + 1) * 35 Then
