@@ -173,9 +173,9 @@ Partial Public Class zVisualFatturaR
                     RIGHEfatte = RIGHEfatte + 1
                 Else
                     ' Long descriptions are cut into 35-character chunks printed on consecutive
-                    ' lines, with the amounts on the last line. For 80 characters, Int(80/36)+1 =
+                    ' lines, with the amounts on the last line. For 80 characters, Int(80/35)+1 =
                     ' 3 chunks: 0-35, 35-70 and 70-80.
-                    Dim NumeroIterazioni As Integer = Int(DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length / 36) + 1
+                    Dim NumeroIterazioni As Integer = Int(DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length / 35) + 1
                     Dim Spazio As Integer = 0
                     For j = 0 To NumeroIterazioni - 1
                         If DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length > (j + 1) * 35 Then
