@@ -189,8 +189,8 @@ Partial Public Class zVisualRicevutaFiscale
                     ' The description is split into 35-character chunks. Each chunk except the
                     ' last moves down one slot. The last chunk stays on the current slot, so the
                     ' amounts and the quantity print beside it. For example, 50 characters gives
-                    ' Int(50/36)+1 = 2 chunks: 35 characters, then 15.
-                    RigheAssegnabili = Int((DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length / 36)) + 1
+                    ' Int(50/35)+1 = 2 chunks: 35 characters, then 15.
+                    RigheAssegnabili = Int((DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length / 35)) + 1
                     LunPrec = 0
                     For j = 0 To RigheAssegnabili - 1
                         If DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length > (j + 1) * 35 Then
