@@ -155,8 +155,8 @@ Partial Public Class ModRicevutaFiscale
                     Dim IloopCounter, j, K As Integer
                     Dim NumeroRigheRelativeAllaDescrizione As Integer
                     ' Long descriptions are cut into 35-character chunks. Example: 80 characters
-                    ' gives Int(80/36)+1 = 3 lines, of 35, 35 and 10 characters.
-                    NumeroRigheRelativeAllaDescrizione = Int(DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length / 36) + 1
+                    ' gives Int(80/35)+1 = 3 lines, of 35, 35 and 10 characters.
+                    NumeroRigheRelativeAllaDescrizione = Int(DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length / 35) + 1
                     IloopCounter = 0
                     For j = 0 To NumeroRigheRelativeAllaDescrizione - 1
                         If DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length > (j + 1) * 35 Then
