@@ -47,6 +47,7 @@ ErrorHandler:
     End Sub
     Private Sub inserisciriga()
         On Error GoTo ErrorHandler
+        Dim sconto As Double = CDbl(TextBox14.Text)
         ' The row is added first, and every later step addresses it as the last row of the grid.
         DataGridView1.Rows.Add(1)
         Dim decimali
@@ -84,13 +85,12 @@ ErrorHandler:
         Else
             decimali = ",00"
         End If
-        ' An empty or non-numeric TextBox14 raises here. The row added at the start then stays
-        ' partly filled.
+        ' An empty or non-numeric TextBox14 has already raised before the row was added.
         DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value = (1 * TextBox14.Text) & decimali
         DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(5).Value = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(1).Value * DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(4).Value
         riga6 = CDbl(DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(5).Value - DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value)
-        ' Int truncates, so a discount below 1 counts as 0 and takes the second branch.
-        If Int(TextBox14.Text) <> 0 Then
+        ' Any discount other than 0, one below 1 as well, takes the first branch.
+        If sconto <> 0 Then
             riga8 = CDbl(DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(9).Value)
             riga9 = CDbl(DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value)
             Dim puc As Double = CDbl(DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(1).Value)
@@ -104,7 +104,7 @@ ErrorHandler:
         Else
             Double.TryParse(TextBox12.Text, prezzorivad1)
             conversiondiv = Math.Round(prezzorivad1, 3, MidpointRounding.AwayFromZero)
-            prezzorivad1 = conversiondiv.ToString & decimali
+            prezzorivad1 = conversiondiv
             ' Second branch: cell 8 = round(round(price + cell 9 * rate/100 - discount, 2) * cell
             ' 1, 2). With price 10, rate 20, discount 0 and cell 1 = 2 it gives round(12 * 2) =
             ' 24.
