@@ -397,8 +397,9 @@ errore:
         ' Order matters. sistemadecimali formats the last row of DataGridView1, so the row must be
         ' inserted first. It runs last so that it pads whatever the two calls above left in the
         ' grids.
+        Dim righe As Integer = DataGridView1.Rows.Count
         inserisciriga()
-
+        If DataGridView1.Rows.Count = righe Then Exit Sub
 
         aggiornatotali()
 
