@@ -8,6 +8,7 @@ Partial Public Class ModDDT
         On Error GoTo ERR_Button1_Click
         Dim aliq As Integer
         Dim rata As String
+        Dim sconto As Double = CDbl(TextBox14.Text)
         DataGridView1.Rows.Add(1)
         ' Exactly one comma means the price already has decimals. Otherwise ",00" is appended, so
         ' "12" becomes "12,00".
@@ -26,15 +27,14 @@ Partial Public Class ModDDT
         ' Only these three rates and "Esente" set cell 6. Any other text leaves it empty.
         If ComboBox3.Text = "4" Or ComboBox3.Text = "10" Or ComboBox3.Text = "20" Then DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(6).Value = ComboBox3.Text
         If UBound(Split(TextBox14.Text, ",")) = 1 Then rata = "" Else rata = ",00"
-        ' An empty discount makes CDbl raise an error, so the handler runs while the new row stays
-        ' in the grid partly filled.
+        ' An empty discount has already made CDbl raise an error before the row was added.
         DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value = (1 * CDbl(TextBox14.Text)) & rata
         ' Cells hold strings, so the multiplication converts them by late binding with the current
         ' culture; the comma decimal separator depends on it.
         DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(5).Value = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(1).Value * DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(4).Value
         Dim s As Double = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(5).Value - DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value
-        ' Int truncates, so only the integer part of the discount decides the branch.
-        If (Int(TextBox14.Text)) <> 0 Then
+        ' Any discount other than 0, one below 1 as well, takes this branch.
+        If sconto <> 0 Then
             Dim impg As Double = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(4).Value
 
             Dim imps As Double = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value
@@ -94,7 +94,11 @@ ERR_Button1_Click:
             ComboBox5.SelectedItem = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(2).Value.ToString() 'codice articolo
             TextBox11.Text = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(3).Value.ToString() 'descrizione
             TextBox12.Text = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(4).Value.ToString() 'prezzo unitario
-            ComboBox3.SelectedItem = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(6).Value.ToString() 'aliquota iva
+            If DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(6).Value.ToString() = "0" Then
+                ComboBox3.SelectedItem = "Esente"
+            Else
+                ComboBox3.SelectedItem = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(6).Value.ToString() 'aliquota iva
+            End If
             TextBox14.Text = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value.ToString() 'importo sconto
             Button2.Visible = True
 
@@ -168,7 +172,15 @@ ERR_Button1_Click:
 
 
         ' The loop stops at the first line with rate 0, so ARTIVA is 1 if any line is exempt.
-        ' Otherwise the last line leaves it at 0. With no lines it changes nothing.
+        ' Otherwise the last line leaves it at 0. With no lines it is cleared as well.
+        If DataGridView1.RowCount = 0 Then
+            ARTIVA = 0
+            ComboBox6.Enabled = True
+            ComboBox6.Visible = False
+            TextBox13.Visible = False
+            Label17.Visible = False
+            Label18.Visible = False
+        End If
         For contariga = 0 To DataGridView1.RowCount - 1
             If DataGridView1.Rows(contariga).Cells(6).Value = "0" Then
                 ARTIVA = 1
