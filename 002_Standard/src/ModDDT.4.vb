@@ -396,8 +396,9 @@ Errore:
         End If
         ' aggiornatotali reads the last row of DataGridView1, so the new row must be inserted
         ' before the totals are updated.
+        Dim righe As Integer = DataGridView1.Rows.Count
         inserisciriga()
-        aggiornatotali()
+        If DataGridView1.Rows.Count > righe Then aggiornatotali()
     End Sub
     Private Sub aggiornatotali(Optional ByVal posizione As Integer = -1, Optional ByVal segno As Integer = 1)
 
