@@ -19,6 +19,7 @@ Partial Public Class ModDDT
         Else
             provv2 = ",00"
         End If
+        provv = 1 * TextBox14.Text
         ' A current row is required. Without one, CurrentRow is Nothing and the handler reports
         ' the error.
         DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(0).Value = ComboBox2.Text
@@ -49,8 +50,8 @@ Partial Public Class ModDDT
         DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value = 1 * TextBox14.Text & provv2
         DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(1).Value * DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(4).Value
         provv = CDbl(DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value)
-        ' Only the integer part is tested, so a discount below 1 takes the per-unit branch below.
-        If Int(TextBox14.Text) <> 0 Then
+        ' Any discount other than 0, one below 1 as well, takes this branch.
+        If CDbl(TextBox14.Text) <> 0 Then
             Dim nettoI As Double, unaliquota As Integer, impo As Double
             Dim sconto
 
