@@ -48,9 +48,8 @@ Partial Public Class ModDDT
         DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(1).Value * DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(4).Value
         Dim primovalore As Double = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value
 
-        ' Only a discount whose integer part is nonzero takes this branch, so a discount below 1
-        ' uses the per-unit formula below.
-        If Int(TextBox14.Text) <> 0 Then
+        ' Any discount other than 0, one below 1 as well, takes this branch.
+        If CDbl(TextBox14.Text) <> 0 Then
             Dim calcolosconti As Double = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(4).Value
             Dim scontovalore As Double = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value
             Dim qnt As Double = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(1).Value
