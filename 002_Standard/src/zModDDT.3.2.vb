@@ -54,9 +54,8 @@ Partial Public Class zModDDT
         DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value = 1 * TextBox14.Text & virgola
         DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(5).Value = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(1).Value * DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(4).Value
         d_value = (DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(5).Value - DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value)
-        ' Int truncates, so a discount below 1, such as "0,5", takes the branch at 109 and not
-        ' this one.
-        If Int(TextBox14.Text) <> 0 Then
+        ' Any discount other than 0, one below 1 such as "0,5" as well, takes this branch.
+        If CDbl(TextBox14.Text) <> 0 Then
             'calcolo imponibile con omaggio
             prezzounitario = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(4).Value
             prezzototale = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value
