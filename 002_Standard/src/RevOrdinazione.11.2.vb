@@ -247,8 +247,8 @@ Partial Public Class RevOrdinazione
 
         valspeseincasso = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value
 
-        ' Int truncates, so a discount below 1 (for example 0,50) takes the undiscounted branch.
-        If Int(TextBox14.Text) <> 0 Then
+        ' Any discount other than 0, one below 1 (for example 0,50) as well, takes this branch.
+        If CDbl(TextBox14.Text) <> 0 Then
             nettomerceprezzo = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(9).Value
             nSconto = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value
             qassociata = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(1).Value
