@@ -256,9 +256,8 @@ errHandler:
         'Tot Lordo
         Dim TOTLORDO As Double = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(5).Value - DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value
 
-        ' Int truncates, so a discount below 1 (e.g. 0,5) counts as 0 and takes the no-discount
-        ' branch.
-        If Int(TextBox14.Text) <> 0 Then 'SE CI SONO SCONTI
+        ' Any discount other than 0, one below 1 (e.g. 0,5) as well, takes this branch.
+        If CDbl(TextBox14.Text) <> 0 Then 'SE CI SONO SCONTI
 
             Dim formula2 As Double
             Dim formula3 As Double
