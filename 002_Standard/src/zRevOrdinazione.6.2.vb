@@ -200,8 +200,8 @@ Partial Public Class zRevOrdinazione
             DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(1).Value * DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(4).Value
             Sconti3 = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value
 
-            ' Int truncates, so a discount such as 0,40 gives 0 and takes the Else branch.
-            If Not Int(TextBox14.Text) = 0 Then
+            ' Any discount other than 0, one such as 0,40 as well, takes this branch.
+            If Not CDbl(TextBox14.Text) = 0 Then
                 PrezzoN = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(9).Value
                 Netto1 = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value
                 Prezziamo = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(1).Value
