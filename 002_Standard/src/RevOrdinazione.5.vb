@@ -50,6 +50,7 @@ UsageError:
     Private Sub inserisciriga()
         On Error GoTo UsageError
         Dim DecR As Object
+        Dim sconto As Double = CDbl(TextBox14.Text)
         DataGridView1.Rows.Add(1)
         ' Text with exactly one comma already has decimals. Otherwise ",00" is appended, so "12"
         ' is shown as "12,00".
@@ -89,8 +90,8 @@ UsageError:
         Dim var3 As Object
         Dim var2 As Integer
         var1 = (DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(5).Value - DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value)
-        ' Int truncates, so a discount below 1, such as 0,50, also takes the second branch.
-        If Int(TextBox14.Text) <> 0 Then
+        ' Any discount other than 0, one below 1 such as 0,50 as well, takes this branch.
+        If sconto <> 0 Then
             varprezzop = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(9).Value()
             varq = (DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value())
             varprezzopo = (DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(1).Value())
@@ -105,7 +106,7 @@ UsageError:
             DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(8).Value = var3
         Else
             Double.TryParse(TextBox12.Text, prezzo)
-            prezzo = Math.Round(prezzo, 3, MidpointRounding.AwayFromZero).ToString & DecR
+            prezzo = Math.Round(prezzo, 3, MidpointRounding.AwayFromZero)
             ' VAT-inclusive unit price less cell 7, rounded, then times quantity. For example,
             ' price 10, VAT 20, discount 0 and quantity 2: (10 + 2 - 0) * 2 = 24,00.
             DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(8).Value = Math.Round(Math.Round((prezzo + (DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(9).Value * (DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(6).Value / 100))) - DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value, 2, MidpointRounding.AwayFromZero) * DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(1).Value, 2, MidpointRounding.AwayFromZero)
