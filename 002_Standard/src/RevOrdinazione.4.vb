@@ -315,7 +315,9 @@ L0:
         ' The padding must run after the row is inserted and the totals are recalculated, because
         ' it rewrites the last row of DataGridView1 and the DataGridView2 and DataGridView3 cells
         ' that those steps fill.
+        Dim righe As Integer = DataGridView1.Rows.Count
         inserisciriga()
+        If DataGridView1.Rows.Count = righe Then Exit Sub
         aggiornatotali()
         sistemadecimali()
         Button2.Visible = False
