@@ -8,7 +8,7 @@ Partial Public Class RevOrdinazione
     ''' controls. The removal has to come first, because cells 5, 7 and 8 are overwritten further
     ''' down.
     ''' </summary>
-    Private Sub modificariga()
+    Private Function modificariga() As Boolean
         On Error GoTo L0
 
         Dim posizione As Integer = 0
@@ -36,6 +36,8 @@ Partial Public Class RevOrdinazione
         End If
 
 
+        Dim sconto As Double = CDbl(TextBox14.Text)
+        modificariga = True
         ' Takes away the row's previous total (cell 5), discount (cell 7) and VAT-included amount
         ' (cell 8) from that rate's summary, rounded to 2 decimals away from zero.
         DataGridView2.Rows(posizione).Cells(0).Value = Math.Round(DataGridView2.Rows(posizione).Cells(0).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value, 2, MidpointRounding.AwayFromZero)
@@ -97,8 +99,8 @@ Partial Public Class RevOrdinazione
         Veddi5 = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value
 
 
-        ' Int truncates, so a discount below 1, e.g. "0,50", takes the Else branch.
-        If Int(TextBox14.Text) <> 0 Then
+        ' Any discount other than 0, one below 1 such as "0,50" as well, takes this branch.
+        If sconto <> 0 Then
             'imponibile
 
             Dim VeddiPrezzo As Double = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(9).Value
@@ -120,7 +122,7 @@ Partial Public Class RevOrdinazione
             Dim valornumericotrasformato As Double
             Double.TryParse(TextBox12.Text, valornumericotrasformato)
 
-            valornumericotrasformato = Math.Round(valornumericotrasformato, 3, MidpointRounding.AwayFromZero).ToString & valorestringa
+            valornumericotrasformato = Math.Round(valornumericotrasformato, 3, MidpointRounding.AwayFromZero)
 
 
             ' ((price + price × rate/100) - discount), rounded, then × quantity. Example with 10,
@@ -141,7 +143,7 @@ L0:
             File.AppendAllText(Filename, Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " + Me.Name.ToString + " - Descrizione Tecnica: " & Err.Description & vbCrLf)
         End If
 
-    End Sub
+    End Function
 
     ''' <summary>
     ''' Looks up CONTENUTO for the chosen ARTIVA code and shows it in TextBox13. OLE DB binds "?" by
