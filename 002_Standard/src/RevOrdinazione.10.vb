@@ -195,8 +195,7 @@ errore:
 
         ' The order matters. The totals read the edited row's amounts first, and only then does
         ' the padding rewrite those amounts as text.
-        modificariga()
-        aggiornatotaliMOD()
+        If modificariga() Then aggiornatotaliMOD()
         sistemadecimaliMOD()
         Button2.Visible = False
 
