@@ -195,6 +195,20 @@ gestioneerrore:
             ' rename.
             riempicombomagazzini()
             ComboBox1.Text = ""
+            TextBox1.Enabled = False
+            TextBox2.Enabled = False
+            TextBox3.Enabled = False
+            TextBox4.Enabled = False
+            TextBox5.Enabled = False
+            TextBox6.Enabled = False
+            TextBox7.Enabled = False
+            TextBox8.Enabled = False
+            TextBox9.Enabled = False
+            TextBox10.Enabled = False
+            TextBox11.Enabled = False
+            TextBox12.Enabled = False
+            Button1.Enabled = False
+            Button2.Enabled = False
         End If
     End Sub
 
