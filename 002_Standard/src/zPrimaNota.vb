@@ -267,6 +267,8 @@ Public Class zPrimaNota
             TextBox1.Text = data & Appendix
 
 
+        Else
+            TextBox1.Text = "0,00"
         End If
         If objConnection.State = ConnectionState.Open Then objConnection.Close()
 
@@ -430,6 +432,7 @@ stampans:
             PrintPreviewDialog1.Document.PrinterSettings.PrinterName = Principale.TextBox8.Text
         End If
         PrintPreviewDialog1.ShowDialog()
+        PrintPreviewDialog1.Dispose()
     End Sub
 
     Private Sub PrintDocument1_PrintPage(ByVal sender As System.Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument1.PrintPage
