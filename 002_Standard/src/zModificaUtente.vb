@@ -116,7 +116,7 @@ ErrorForm:
         ' The station's owner is kept in the Access file, where the users' forms write it.
         Sql1 = "SELECT Nome FROM Utente2 WHERE ID=1"
         NOMEORI = LeggiValore(objConnectionLOC, Sql1)
-        If NOMEORI = ComboBox2.Text Then
+        If NOMEORI = ComboBox2.Text And TextBox3.Text = TextBox4.Text Then
             Sql1 = "UPDATE Utente2 SET Nome=@Nome WHERE ID=1"
             EseguiComando(objConnectionLOC, Sql1, TextBox1.Text)
         End If
@@ -124,6 +124,7 @@ ErrorForm:
             TextBox8.Text = "Controllare la Password"
             TextBox3.Text = ""
             TextBox4.Text = ""
+            objConnection.Close()
             Exit Sub
         End If
         If TextBox2.Text = "" Then TextBox2.Text = "-"
@@ -220,7 +221,7 @@ ErrorForm:
             If carattere = 376 Then carattere = 159
         End If
 
-        If carattere - KEY > 255 Then
+        If carattere - KEY < 1 Then
             carattere = carattere + 255
         End If
         codificato = Chr(carattere - KEY).ToString
@@ -337,6 +338,7 @@ ErrorForm:
         End If
         Exit Sub
 ErrorForm:
+        If myReader IsNot Nothing AndAlso Not myReader.IsClosed Then myReader.Close()
         MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
         File.AppendAllText(Application.StartupPath & "\Error.log", DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbNewLine)
     End Sub
