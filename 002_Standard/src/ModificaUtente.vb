@@ -133,7 +133,7 @@ ERRORI:
         objDataReaderNome.Read()
         NomeUTENTE = objDataReaderNome(0)
         objDataReaderNome.Close()
-        If NomeUTENTE = ComboBox2.Text = True Then
+        If NomeUTENTE = ComboBox2.Text = True And TextBox3.Text = TextBox4.Text Then
             TextBox1.Text = TextBox1.Text.Replace("'", "''")
             SQL = "UPDATE Utente2 SET Nome='" & TextBox1.Text & "' WHERE ID=1"
             objCommandnome2 = New OleDbCommand(SQL, objConnection)
@@ -145,6 +145,7 @@ ERRORI:
             TextBox8.Text = "Controllare la Password"
             TextBox3.Text = ""
             TextBox4.Text = ""
+            objConnection.Close()
             Exit Sub
         End If
         If TextBox2.Text = "" Then
@@ -263,7 +264,7 @@ ERRORI:
             If carattere = 382 Then carattere = 158
             If carattere = 376 Then carattere = 159
         End If
-        If carattere - spostamento > 255 Then
+        If carattere - spostamento < 1 Then
             carattere = carattere + 255
         End If
         Dim conversione As Integer = carattere - spostamento
