@@ -131,7 +131,7 @@ Errore:
         myreader.Read()
         NomeSalvato = myreader(0)
         myreader.Close()
-        If NomeSalvato = ComboBox2.Text Then
+        If NomeSalvato = ComboBox2.Text And TextBox3.Text = TextBox4.Text Then
             TextBox1.Text = TextBox1.Text.Replace("'", "''")
             strSQL = "UPDATE Utente2 SET Nome='" & TextBox1.Text & "' WHERE ID=" & 1
             MyCommand = New OleDbCommand(strSQL, objConnection)
@@ -144,6 +144,7 @@ Errore:
             TextBox8.Text = "Controllare la Password"
             TextBox3.Text = ""
             TextBox4.Text = ""
+            objConnection.Close()
             Exit Sub
         End If
 
@@ -282,7 +283,7 @@ Errore:
             If carattere = 382 Then : carattere = 158 : End If
             If carattere = 376 Then : carattere = 159 : End If
         End If
-        If carattere - ValoreCarattere > 255 Then
+        If carattere - ValoreCarattere < 1 Then
             carattere = carattere + 255
         End If
 
