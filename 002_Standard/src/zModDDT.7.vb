@@ -456,12 +456,11 @@ ErrorHandler:
             objsqlreader100.Read()
             Dim Dataprova As String = objsqlreader100.Item(0).ToString
             Dim data1 As Date
-            ' An empty or unparseable Data01 falls back to today's date. The day/month/year text
-            ' is converted implicitly using the current culture.
+            ' An empty or unparseable Data01 falls back to today's date, taken from Date.Today.
             If Date.TryParse(Dataprova, data1) Then
                 data1 = CDate(Dataprova)
             Else
-                data1 = Date.Today.Day & "/" & Date.Today.Month & "/" & Date.Today.Year
+                data1 = Date.Today
             End If
             DateTimePicker1.Value = data1
             objsqlreader100.Close()
@@ -474,6 +473,7 @@ ErrorHandler:
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim file = Application.StartupPath & "\Error.log"
             System.IO.File.AppendAllText(file, DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
         Else
         End If
 
