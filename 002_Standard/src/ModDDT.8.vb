@@ -340,6 +340,7 @@ errore:
     End Sub
 
     Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
+        If TextBox12.Text = "" Then Exit Sub
         Dim A As Double = TextBox12.Text
         Dim Combo11 As Integer
         Dim B As String = ComboBox3.Text
@@ -380,12 +381,12 @@ errore:
         ' The day is capped by the month number in ComboBox9: 30 for months 4, 6, 9 and 11, 29 for
         ' month 2, and 31 otherwise. Setting Text here raises TextChanged again, but the capped
         ' value passes the check, so it stops after one round.
-        If (ComboBox9.Text = 11 Or ComboBox9.Text = 9 Or ComboBox9.Text = 4 Or ComboBox9.Text = 6) And TextBox1.Text <> "" Then
+        If (Val(ComboBox9.Text) = 11 Or Val(ComboBox9.Text) = 9 Or Val(ComboBox9.Text) = 4 Or Val(ComboBox9.Text) = 6) And TextBox1.Text <> "" Then
             If TextBox1.Text > 30 Then
                 TextBox1.Text = "30"
             End If
         ElseIf TextBox1.Text <> "" Then
-            If ComboBox9.Text = 2 Then
+            If Val(ComboBox9.Text) = 2 Then
                 If Int(TextBox1.Text) > 29 Then
                     TextBox1.Text = "29"
                 End If
