@@ -398,7 +398,7 @@ Public Class Documenti
     ' The row riga of the order's grid taken off as its user takes it off: picked, pressed with the
     ' right button, and the question that begins "Eliminare la riga selezionata?" (it ends with the
     ' row's code, so the answers of Accedi would take it for a notice) answered Yes here meanwhile.
-    Private Shared Sub TogliRiga(ByVal griglia As DataGridView, ByVal riga As Integer, ByVal messaggi As List(Of String))
+    Friend Shared Sub TogliRiga(ByVal griglia As DataGridView, ByVal riga As Integer, ByVal messaggi As List(Of String))
         Dim risposte As Windows.Forms.Timer = GetType(Programma).GetField("Risponditore", Reflection.BindingFlags.Static Or Reflection.BindingFlags.NonPublic).GetValue(Nothing)
         Dim timer As New Windows.Forms.Timer With {.Interval = 50}
         AddHandler timer.Tick, Sub()
@@ -508,7 +508,7 @@ Public Class Documenti
 
     ' The program started on the storage (Inizia) with its questions answered domanda, lavoro
     ' done on it, the program closed; no error is logged meanwhile.
-    Private Shared Sub Prova(ByVal remota As Boolean, ByVal lavoro As Action(Of Form, List(Of String)), Optional ByVal domanda As DialogResult = DialogResult.Yes)
+    Friend Shared Sub Prova(ByVal remota As Boolean, ByVal lavoro As Action(Of Form, List(Of String)), Optional ByVal domanda As DialogResult = DialogResult.Yes)
         Dim messaggi As New List(Of String)
         Dim principale As Form = Inizia(messaggi, remota, domanda)
         Try
@@ -534,7 +534,7 @@ Public Class Documenti
     End Function
 
     ' The document of Documento emitted, and the messages it showed dropped.
-    Private Shared Sub Emesso(ByVal principale As Form, ByVal messaggi As List(Of String), ByVal tipo As String, ByVal remota As Boolean)
+    Friend Shared Sub Emesso(ByVal principale As Form, ByVal messaggi As List(Of String), ByVal tipo As String, ByVal remota As Boolean)
         Documento(principale, tipo, remota)
         messaggi.Clear()
     End Sub
@@ -543,7 +543,7 @@ Public Class Documenti
     ' in the list as cliente, its surname shown, its two rows), with the first name of the list
     ' picked instead, taken Da Anagrafica (the check box anagrafica), and one more row (3 Lenti at
     ' 20,00 and 22%), not yet saved.
-    Private Shared Function Rivedi(ByVal principale As Form, ByVal voce As String, ByVal nome As String, ByVal cliente As String, ByVal anagrafica As String) As Form
+    Friend Shared Function Rivedi(ByVal principale As Form, ByVal voce As String, ByVal nome As String, ByVal cliente As String, ByVal anagrafica As String) As Form
         Premi(principale, voce)
         Dim documento As Form = Carica(nome)
         Assert.AreEqual(cliente, CType(Casella(documento, "ComboBox8"), ComboBox).Text)
