@@ -68,9 +68,8 @@ Partial Public Class ModDDT
                 End If
                 DataGridView1.Rows(k).Cells(7).Value = Read(7)
                 Totale = (Read(4) * Read(5)) - Read(7) + ((Read(4) * Read(5)) - Read(7)) * Read(6)
-                ' Int rounds down, so this branch runs for cell 7 values of 1 or more and for
-                ' negatives. The Else branch gets values from 0 up to just under 1.
-                If Int(DataGridView1.Rows(k).Cells(7).Value) <> 0 Then
+                ' Any discount other than 0, one below 1 included, takes this branch.
+                If DataGridView1.Rows(k).Cells(7).Value <> 0 Then
                     Dim importo As Double, percentuale As Object, sconto, sconto2 As Double, Iva As Integer, TotaleRiga As Object
                     importo = DataGridView1.Rows(k).Cells(4).Value
                     sconto2 = DataGridView1.Rows(k).Cells(7).Value
