@@ -219,8 +219,8 @@ Interr:
 
         nettoapagareinser = CDbl(DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(5).Value - DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value)
 
-        ' Int truncates, so a discount below 1 takes the second branch.
-        If Int(TextBox14.Text) <> 0 Then
+        ' Any discount other than 0, one below 1 included, takes this branch.
+        If CDbl(TextBox14.Text) <> 0 Then
             prezzoivascontata = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(9).Value
             sconto = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value
             ponderazione = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(1).Value
