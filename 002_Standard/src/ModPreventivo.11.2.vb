@@ -213,9 +213,8 @@ Partial Public Class ModPreventivo
             DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(1).Value * DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(4).Value
             importo = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value
 
-            ' Int truncates the deposit, so a deposit below 1, such as "0,5", takes the branch for
-            ' no deposit.
-            If Int(TextBox14.Text) <> 0 Then
+            ' Any deposit other than 0, one below 1 included, takes this branch.
+            If CDbl(TextBox14.Text) <> 0 Then
 
                 COSTON = (DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(9).Value)
                 IMPOINT = (DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value)
