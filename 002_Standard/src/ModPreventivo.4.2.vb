@@ -69,7 +69,7 @@ Partial Public Class ModPreventivo
         totalecrisc = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(5).Value - DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value
 
         '------ CALCOLO SCONTO
-        If Int(TextBox14.Text) <> 0 Then
+        If CDbl(TextBox14.Text) <> 0 Then
 
             ' This branch runs only when the integer part of the discount is nonzero. Int drops
             ' the decimals, so a discount such as 0,50 takes the other branch.
