@@ -425,9 +425,8 @@ Errore:
 
                 prezzo1 = (objdatareader4(4) * objdatareader4(5)) - objdatareader4(7) + ((objdatareader4(4) * objdatareader4(5)) - objdatareader4(7)) * objdatareader4(6)
 
-                ' Int truncates, so a promotion below 1, such as 0.50, takes the other branch.
-                ' There it is subtracted per unit, before the quantity multiplies it.
-                If Int(DataGridView1.Rows(riga).Cells(7).Value) <> 0 Then
+                ' Any discount other than 0, one below 1 included, takes this branch.
+                If DataGridView1.Rows(riga).Cells(7).Value <> 0 Then
 
                     Dim PREZZOmioapenascontatto As Double
 
