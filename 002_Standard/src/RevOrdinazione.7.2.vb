@@ -247,10 +247,8 @@ Err_Form:
                 End If
                 DataGridView1.Rows(i).Cells(7).Value = dTreader1.Item(7) 'CARICO SCONTO A VALORE
                 TOTALEFATTURAIVATA = ((dTreader1.Item(4) * dTreader1.Item(5) - dTreader1.Item(7))) + ((((dTreader1.Item(4) * dTreader1.Item(5) - dTreader1.Item(7))) * dTreader1.Item(6))) 'DA
-                ' Int rounds down, so a fixed amount from 0 up to but not including 1 (for example
-                ' 0.50) takes the Else branch. There it is subtracted per unit before multiplying
-                ' by quantity, not once per line.
-                If Int(DataGridView1.Rows(i).Cells(7).Value) <> 0 Then
+                ' Any discount other than 0, one below 1 included, takes this branch.
+                If DataGridView1.Rows(i).Cells(7).Value <> 0 Then
                     Dim SCONTOV As Double = CType(TOTALEFATTURASENZAIVAA, Double)
                     Dim SCONTOA As Double = CType(DataGridView1.Rows(i).Cells(7).Value, Double)
                     Dim QTA As Double = CType(DataGridView1.Rows(i).Cells(1).Value, Double)
