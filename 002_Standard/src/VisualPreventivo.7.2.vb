@@ -84,9 +84,8 @@ Partial Public Class VisualPreventivo
             imponibile = CDbl((objdatareader(4) * objdatareader(5) - objdatareader(7)) + (objdatareader(4) * objdatareader(5) - objdatareader(7)) * objdatareader(6))
 
 
-            ' Int truncates toward zero, so a flat amount between −1 and 1 takes the else branch,
-            ' where it is taken off each unit before the quantity multiplies it.
-            If Int(DataGridView1.Rows(i).Cells(7).Value) <> 0 Then
+            ' Any discount other than 0, one below 1 included, takes this branch.
+            If DataGridView1.Rows(i).Cells(7).Value <> 0 Then
 
 
                 sconto2 = prezzo
