@@ -112,7 +112,7 @@ Partial Public Class VisualRicevutaFiscale
 				importo = (reader2(4) * reader2(5)) - reader2(7) + ((reader2(4) * reader2(5)) - reader2(7)) * reader2(6)
 
 				'se non va bene funzione gestione sconto precedente la cosa funziona con i segni,non mi quadra il conto se sconto uguale a zero e il conto cambia segno non posso fare la disequazione per funzione immediata
-				If Int(DataGridView1.Rows(i).Cells(7).Value) <> 0 Then
+				If DataGridView1.Rows(i).Cells(7).Value <> 0 Then
 					Dim prezzoprov As Double
 					Dim scontoprov As Double
 					Dim quantitàprov As Double
