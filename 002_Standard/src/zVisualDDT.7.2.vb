@@ -410,8 +410,8 @@ myerror:
 
             rs0 = CDbl((rs1a.Item(4) * rs1a.Item(5) - rs1a.Item(7)) + (rs1a.Item(4) * rs1a.Item(5) - rs1a.Item(7)) * rs1a.Item(6))
 
-            ' Int drops the fraction, so a discount below 1, such as 0.50, takes the Else branch.
-            If Int(DataGridView1.Rows(contatore).Cells(7).Value) <> 0 Then
+            ' Any discount other than 0, one below 1 included, takes this branch.
+            If DataGridView1.Rows(contatore).Cells(7).Value <> 0 Then
 
                 Dim prezzonetto As Double = DataGridView1.Rows(contatore).Cells(4).Value
                 Dim sconto As Double = DataGridView1.Rows(contatore).Cells(7).Value
