@@ -104,9 +104,8 @@ Partial Public Class zVisualPreventivo
 
             prezzoservizio = reader.Item(4) * reader.Item(5) - reader.Item(7) + (reader.Item(4) * reader.Item(5) - reader.Item(7)) * reader.Item(6)
 
-            ' Int truncates, so a discount of 0,50 counts as zero here and the line goes through
-            ' the branch below.
-            If Int(DataGridView1.Rows(i).Cells(7).Value) <> 0 Then
+            ' Any discount other than 0, one below 1 included, takes this branch.
+            If DataGridView1.Rows(i).Cells(7).Value <> 0 Then
 
                 importoo = prezzo
                 importoiva = DataGridView1.Rows(i).Cells(7).Value
