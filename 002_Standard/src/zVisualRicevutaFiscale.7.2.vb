@@ -127,7 +127,7 @@ Partial Public Class zVisualRicevutaFiscale
 
                 'IMPONIBILE di RIGA=QTà*Prezzo - SCONTO RIGA
                 '********************************************************
-                If Int(DataGridView1.Rows(i).Cells(7).Value) <> 0 Then
+                If DataGridView1.Rows(i).Cells(7).Value <> 0 Then
                     Dim mpreziva As Double = sc_fiva2
                     Dim mscontoriga As Double = DataGridView1.Rows(i).Cells(7).Value
                     ' The quantity comes from column 1, which holds Item(4), the same field
