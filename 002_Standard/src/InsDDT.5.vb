@@ -51,7 +51,7 @@ Partial Public Class InsDDT
 
         Dim sconto As Double = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(5).Value - DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value
         ' arrotondamento ok
-        If Int(TextBox14.Text) <> 0 Then
+        If CDbl(TextBox14.Text) <> 0 Then
 
             'ARROTONDAMENTO CON MAGGIORAZIONI
 
@@ -87,7 +87,7 @@ Partial Public Class InsDDT
             DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(8).Value = TOT
 
         Else
-            ' This branch runs when the whole part of the discount is 0, which includes "0,50".
+            ' This branch runs when the discount is 0.
             ' The discount is subtracted per unit before multiplying by quantity. Example: price
             ' 10, rate 20, discount 0, quantity 3 gives 12 * 3 = 36.
             DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(8).Value = Math.Round(DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(4).Value + (DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(4).Value * (DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(6).Value / 100)) - DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value, 2, MidpointRounding.AwayFromZero) * DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(1).Value
@@ -124,7 +124,11 @@ ErrorHandler:
             ComboBox5.SelectedItem = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(2).Value.ToString
             TextBox11.Text = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(3).Value.ToString
             TextBox12.Text = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(4).Value.ToString
-            ComboBox3.SelectedItem = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(6).Value.ToString
+            If DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(6).Value.ToString = "0" Then
+                ComboBox3.SelectedItem = "Esente"
+            Else
+                ComboBox3.SelectedItem = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(6).Value.ToString
+            End If
             TextBox14.Text = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value.ToString
 
 
@@ -209,12 +213,20 @@ ErrorHandler:
 
 
     ''' <summary>
-    ''' Shows the exemption controls if any line has rate 0, and hides them otherwise. With no rows
-    ''' the loop body never runs, so the controls keep their state.
+    ''' Shows the exemption controls if any line has rate 0, and hides them otherwise, also with no
+    ''' rows.
     ''' </summary>
     Private Sub controlloartiva()
         Dim i As Integer
 
+        If DataGridView1.RowCount = 0 Then
+            ARTIVA = 0
+            ComboBox6.Enabled = True
+            ComboBox6.Visible = False
+            TextBox13.Visible = False
+            Label17.Visible = False
+            Label18.Visible = False
+        End If
         For i = 0 To DataGridView1.RowCount - 1
             ' Exempt lines hold 0 in this column (set in inserisciriga).
             If DataGridView1.Rows(i).Cells(6).Value = "0" Then
