@@ -48,8 +48,8 @@ Partial Public Class InsDDT
         DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(1).Value * DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(4).Value
         Dim arrotdip As Double
         arrotdip = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value
-        ' Int truncates, so a discount below 1, such as 0,50, takes the Else branch.
-        If Int(TextBox14.Text) <> 0 Then
+        ' Any discount other than 0, including one below 1 such as 0,50, takes this branch.
+        If CDbl(TextBox14.Text) <> 0 Then
             Dim c As Double 'prezzo
             Dim sc As Double
             Dim scp As Double
@@ -79,8 +79,8 @@ Partial Public Class InsDDT
             iva = Math.Round((c + (((c - (sc / pers)) * perciva) / 100)) * pers - sc, 2, MidpointRounding.AwayFromZero)
             DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(8).Value = iva
         Else
-            ' Here the discount is per unit and is rounded before multiplying by cell 1. For price
-            ' 10, rate 20, discount 0,5, cell 1 = 2: (10+2-0,5)*2 = 23.
+            ' Here the discount is 0 and the unit amount is rounded before multiplying by cell 1. For
+            ' price 10, rate 20, cell 1 = 2: (10+2)*2 = 24.
             DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(8).Value = Math.Round((DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(4).Value + (DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(4).Value / 100 * DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(6).Value)) - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value, 2, MidpointRounding.AwayFromZero) * DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(1).Value
         End If
         Exit Sub
