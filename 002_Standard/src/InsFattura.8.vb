@@ -89,9 +89,8 @@ Partial Public Class InsFattura
 
 
         Imponibile = DataGridView1.Rows(DataGridView1.CurrentRow.Index.ToString).Cells(5).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index.ToString).Cells(7).Value
-        ' Only the whole part of the discount is tested, so a discount of 0,50 takes the Else
-        ' branch.
-        If Int(TextBox14.Text) <> 0 Then
+        ' Any discount other than 0, including one below 1 such as 0,50, takes this branch.
+        If CDbl(TextBox14.Text) <> 0 Then
             Dim Quantita As Double
             Quantita = DataGridView1.Rows(DataGridView1.CurrentRow.Index.ToString).Cells(9).Value
             Dim Sconto, Prezzo As Double
