@@ -117,9 +117,8 @@ errorh:
         DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(5).Value = (DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(1).Value * DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(4).Value)
         Dim TOTSCONT As Double = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(5).Value - DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value
 
-        ' Only the integer part of the discount is tested, so a discount such as 0,50 takes the
-        ' Else branch.
-        If Int(TextBox14.Text) <> 0 Then
+        ' Any discount other than 0, including one below 1 such as 0,50, takes this branch.
+        If CDbl(TextBox14.Text) <> 0 Then
             Dim DOPPIOARTIVA, PREZZOARTIVA, PREZZOCB, QNTCB, numeroriga As Double, IVARIGA As Integer, PREZZO As Object, TOTRIGA, TOTRIGAARTIVA As Double
 
             numeroriga = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(9).Value
@@ -139,7 +138,7 @@ errorh:
             DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(8).Value = PREZZO
         Else
             Double.TryParse(TextBox12.Text, numero)
-            numero = (Math.Round(numero, 3, MidpointRounding.AwayFromZero).ToString) & MiaStringa
+            numero = Math.Round(numero, 3, MidpointRounding.AwayFromZero)
 
             ' Here the discount is taken off each unit after VAT, then multiplied by quantity.
             ' With price 10, rate 22, discount 0 and quantity 2, the result is 12,20 × 2 = 24,40.
