@@ -444,9 +444,8 @@ Errore:
             Dim Imponibile As Double = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(5).Value - DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value
 
 
-            ' Int truncates, so a discount below 1, such as 0,50, takes the Else branch. That
-            ' branch still subtracts cell 7.
-            If Int(TextBox14.Text) <> 0 Then 'se sconto ciclo
+            ' Any discount other than 0, including one below 1 such as 0,50, takes this branch.
+            If CDbl(TextBox14.Text) <> 0 Then 'se sconto ciclo
 
                 Dim Prezzo_arr As Double = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(9).Value 'prezzo senza decimali
                 Dim Sconto1 As Double = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value 'sconto
