@@ -94,8 +94,8 @@ Partial Public Class InsOrdinazione
         Sconto4Datagrid = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value
 
 
-        ' Int truncates, so a discount below 1 takes the no-discount path.
-        If Int(TextBox14.Text) <> 0 Then
+        ' Any discount other than 0, including one below 1 such as 0,50, takes this branch.
+        If CDbl(TextBox14.Text) <> 0 Then
 
 
             Prezzo4datagrid = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(4).Value
