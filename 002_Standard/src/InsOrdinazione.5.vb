@@ -143,9 +143,8 @@ errorHandler:
         DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(5).Value = CDbl(DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(1).Value) * CDbl(DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(4).Value)
         ' 5 - 7
         S = CDbl(DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(5).Value - DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value)
-        ' Int truncates the discount, so any discount below 1, such as 0,50, also takes the Else
-        ' branch.
-        If Not Int(TextBox14.Text) = 0 Then
+        ' Any discount other than 0, including one below 1 such as 0,50, takes this branch.
+        If Not CDbl(TextBox14.Text) = 0 Then
 
             c2 = CDbl(DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(9).Value)
             S2 = CDbl(DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value)
@@ -274,11 +273,18 @@ errorHandler:
         End If
     End Sub
     ''' <summary>
-    ''' Shows the exempt controls if any row has rate 0. With no rows the loop does not run and the
-    ''' previous state stays.
+    ''' Shows the exempt controls if any row has rate 0. With no rows they are hidden and ARTIVA is 0.
     ''' </summary>
     Private Sub controlloartiva()
         Dim riga As Integer
+        If DataGridView1.RowCount = 0 Then
+            ARTIVA = 0
+            ComboBox6.Enabled = True
+            ComboBox6.Visible = False
+            TextBox13.Visible = False
+            Label17.Visible = False
+            Label18.Visible = False
+        End If
         For riga = 0 To DataGridView1.RowCount - 1
             ' Cell 6 holds Integer 0 for exempt lines. The loose comparison converts "0" and
             ' matches.
