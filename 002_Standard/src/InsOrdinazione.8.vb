@@ -463,8 +463,8 @@ Partial Public Class InsOrdinazione
         ' with the comma as the decimal separator.
         DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(1).Value * DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(4).Value
         TOTREALE = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value
-        ' Int truncates, so a discount below 1, such as "0,50", takes the branch without discount.
-        If Int(TextBox14.Text) <> 0 Then
+        ' Any discount other than 0, including one below 1 such as 0,50, takes this branch.
+        If CDbl(TextBox14.Text) <> 0 Then
 
 
             PREZZOUNITARIO = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(4).Value
@@ -484,7 +484,7 @@ Partial Public Class InsOrdinazione
         Else
 
             Double.TryParse(TextBox12.Text, PREZZOUNITARIO)
-            PREZZOUNITARIO = Math.Round(PREZZOUNITARIO, 3, MidpointRounding.AwayFromZero).ToString & STRINGA
+            PREZZOUNITARIO = Math.Round(PREZZOUNITARIO, 3, MidpointRounding.AwayFromZero)
             ' (price + price × VAT% − discount) × quantity. For example, (100 + 22 − 0) × 2 = 244.
             DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(8).Value = Math.Round((PREZZOUNITARIO + ((DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(4).Value * (DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(6).Value / 100#) - (DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value)))) * DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(1).Value, 2, MidpointRounding.AwayFromZero)
             ' Leaves before the deshestr label.
