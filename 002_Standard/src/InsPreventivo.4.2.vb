@@ -101,8 +101,8 @@ Err_Renamed:
         ' Cell 5 is quantity times the 2-place price, before discount and VAT.
         DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(5).Value = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(1).Value * DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(4).Value
         sommarighe = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(5).Value - DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value
-        ' Int truncates, so a discount below 1, such as 0,5, takes the Else branch.
-        If Int(TextBox14.Text) <> 0 Then
+        ' Any discount other than 0, including one below 1 such as 0,50, takes this branch.
+        If CDbl(TextBox14.Text) <> 0 Then
             preunitario = DataGridView1.Rows((DataGridView1.Rows.Count) - 1).Cells(9).Value
             ivavalore = DataGridView1.Rows((DataGridView1.Rows.Count) - 1).Cells(7).Value
             qta = DataGridView1.Rows((DataGridView1.Rows.Count) - 1).Cells(1).Value
@@ -116,7 +116,7 @@ Err_Renamed:
             DataGridView1.Rows((DataGridView1.Rows.Count) - 1).Cells(8).Value = moltiplicaC
         Else
             Double.TryParse(TextBox12.Text, preunitario)
-            preunitario = Round(preunitario, 3, MidpointRounding.AwayFromZero).ToString & divisorevirgola
+            preunitario = Round(preunitario, 3, MidpointRounding.AwayFromZero)
             ' Rounds the unit price with VAT and less the discount to 2 places, then multiplies by
             ' the quantity. Example: price 10, rate 22, no discount, qty 3 gives 12.20 × 3 =
             ' 36.60.
