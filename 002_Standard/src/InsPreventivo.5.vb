@@ -136,9 +136,8 @@ Errore:
         ' Example: quantity 2 at price 12,50 gives 25.
         DataGridView1.Rows.Item(DataGridView1.Rows.Count - 1).Cells(5).Value = DataGridView1.Rows.Item(DataGridView1.Rows.Count - 1).Cells(1).Value * DataGridView1.Rows.Item(DataGridView1.Rows.Count - 1).Cells(4).Value ' costo * quantita
         Dim totalepervalutazioneartiva As Double = DataGridView1.Rows.Item(DataGridView1.Rows.Count - 1).Cells(5).Value - DataGridView1.Rows.Item(DataGridView1.Rows.Count - 1).Cells(7).Value
-        ' Int truncates, so a discount below 1 such as 0,50 counts as zero and takes the second
-        ' branch.
-        If Int(TextBox14.Text) <> 0 Then 'sconto non 0 
+        ' Any discount other than 0, including one below 1 such as 0,50, takes this branch.
+        If CDbl(TextBox14.Text) <> 0 Then 'sconto non 0 
             Dim valmod As Double = Math.Round(DataGridView1.Rows.Item(DataGridView1.Rows.Count - 1).Cells(9).Value * DataGridView1.Rows.Item(DataGridView1.Rows.Count - 1).Cells(1).Value - DataGridView1.Rows.Item(DataGridView1.Rows.Count - 1).Cells(7).Value, 2, MidpointRounding.AwayFromZero)
             Dim valmodsc As Double = Math.Round(valmod * DataGridView1.Rows.Item(DataGridView1.Rows.Count - 1).Cells(6).Value / 100, 2, MidpointRounding.AwayFromZero)
             Dim imponibiletotimp As Double = DataGridView1.Rows.Item(DataGridView1.Rows.Count - 1).Cells(9).Value
@@ -254,11 +253,19 @@ Errore:
 
     ''' <summary>
     ''' The loop stops at the first row whose rate is "0" and shows the article-VAT controls. If no
-    ''' row has it, the last iteration leaves ARTIVA at 0 and the controls hidden. With no rows, the
-    ''' loop does not run and the previous state stays.
+    ''' row has it, the last iteration leaves ARTIVA at 0 and the controls hidden. With no rows they
+    ''' are set so before the loop.
     ''' </summary>
     Private Sub controlloartiva()
         Dim i As Integer = 0
+        If DataGridView1.RowCount = 0 Then
+            ARTIVA = 0
+            ComboBox6.Enabled = True
+            ComboBox6.Visible = False
+            TextBox13.Visible = False
+            Label17.Visible = False
+            Label18.Visible = False
+        End If
         While i <= DataGridView1.RowCount - 1
             If DataGridView1.Rows(i).Cells(6).Value = "0" Then
                 ARTIVA = 1
