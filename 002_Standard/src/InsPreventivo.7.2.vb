@@ -292,8 +292,8 @@ Partial Public Class InsPreventivo
         Me.DataGridView1.Rows(Me.DataGridView1.CurrentRow.Index).Cells(5).Value = Me.DataGridView1.Rows(Me.DataGridView1.CurrentRow.Index).Cells(1).Value * Me.DataGridView1.Rows(Me.DataGridView1.CurrentRow.Index).Cells(4).Value     'PREZZO TOTALE
 
         ScontoUnitario = Me.DataGridView1.Rows(Me.DataGridView1.CurrentRow.Index).Cells(5).Value - Me.DataGridView1.Rows(Me.DataGridView1.CurrentRow.Index).Cells(7).Value 'sconto totale imponibile
-        ' Int drops the decimals, so a selling total below 1, such as 0,50, takes the Else branch.
-        If Int(TextBox14.Text) <> 0 Then
+        ' Any discount other than 0, including one below 1 such as 0,50, takes this branch.
+        If CDbl(TextBox14.Text) <> 0 Then
             ImportoUnitarioScontato = Me.DataGridView1.Rows(Me.DataGridView1.CurrentRow.Index).Cells(4).Value
             ScontoPercentuale = Me.DataGridView1.Rows(Me.DataGridView1.CurrentRow.Index).Cells(7).Value
             Quantita = Me.DataGridView1.Rows(Me.DataGridView1.CurrentRow.Index).Cells(1).Value
@@ -305,7 +305,7 @@ Partial Public Class InsPreventivo
         Else
 
             Double.TryParse(TextBox12.Text, imponibile)
-            imponibile = Math.Round(imponibile, 3, MidpointRounding.AwayFromZero).ToString & DecimaliDaAggiungere
+            imponibile = Math.Round(imponibile, 3, MidpointRounding.AwayFromZero)
             Me.DataGridView1.Rows(Me.DataGridView1.CurrentRow.Index).Cells(8).Value = Math.Round(Math.Round(imponibile + (Me.DataGridView1.Rows(Me.DataGridView1.CurrentRow.Index).Cells(4).Value) * (Me.DataGridView1.Rows(Me.DataGridView1.CurrentRow.Index).Cells(6).Value / 100) - Me.DataGridView1.Rows(Me.DataGridView1.CurrentRow.Index).Cells(7).Value, 2, MidpointRounding.AwayFromZero) * Me.DataGridView1.Rows(Me.DataGridView1.CurrentRow.Index).Cells(1).Value, 2, MidpointRounding.AwayFromZero)
 
         End If
