@@ -228,8 +228,8 @@ Partial Public Class InsPreventivo
         ' The amount in cell 5 is quantity (cell 1) times unit price (cell 4).
         DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(1).Value * DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(4).Value
         Dim ImportonettoS As Double = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value
-        ' Int truncates, so a discount below 1, such as 0,5, takes the branch without discount.
-        If Int(TextBox14.Text) <> 0 Then
+        ' Any discount other than 0, including one below 1 such as 0,50, takes this branch.
+        If CDbl(TextBox14.Text) <> 0 Then
             Dim PrezzoV, SCONT, prezzou As Double
             Dim scontimesi As Integer
             prezzou = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(4).Value
