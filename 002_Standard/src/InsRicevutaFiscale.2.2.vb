@@ -151,9 +151,8 @@ gestioneerrore:
         DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(5).Value = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(1).Value * DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(4).Value
         vuoto = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(5).Value - DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value
 
-        ' Int keeps only the integer part, so a discount below 1, such as 0,50, takes the Else
-        ' branch.
-        If Int(TextBox14.Text) <> 0 Then
+        ' Any discount other than 0, including one below 1 such as 0,50, takes this branch.
+        If CDbl(TextBox14.Text) <> 0 Then
             importix = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(9).Value
             sconto = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value
             ' The quantity divides the discount below, so it must be nonzero.
