@@ -133,8 +133,8 @@ errore:
         Dim tot As Double
 
         tot = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(5).Value - DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value
-        ' Int truncates, so a discount below 1, such as "0,50", takes the Else branch.
-        If Int(TextBox14.Text) <> 0 Then
+        ' Any discount other than 0, including one below 1 such as 0,50, takes this branch.
+        If CDbl(TextBox14.Text) <> 0 Then
             Dim prezzo As Double = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(9).Value
             Dim sc As Double = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value
             Dim qt As Double = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(1).Value
@@ -150,7 +150,7 @@ errore:
         Else
             Double.TryParse(TextBox12.Text, vext)
 
-            vext = Math.Round(vext, 3, MidpointRounding.AwayFromZero).ToString & Combo
+            vext = Math.Round(vext, 3, MidpointRounding.AwayFromZero)
 
             ' The unit price plus VAT, less cell 7, is rounded first and then multiplied by
             ' quantity. With price 10, rate 22, quantity 3 and discount 0: 12,20 × 3 = 36,60.
