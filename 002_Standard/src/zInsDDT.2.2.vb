@@ -76,13 +76,12 @@ Partial Public Class zInsDDT
         'totale imponibile riga - GRID DDT
         DataGridView1.Rows.Item(DataGridView1.RowCount - 1).Cells(5).Value = DataGridView1.Rows.Item(DataGridView1.RowCount - 1).Cells(1).Value * DataGridView1.Rows.Item(DataGridView1.RowCount - 1).Cells(4).Value
 
-        ' The branch below tests Int of the deposit, which truncates, so a deposit under 1 such as
-        ' 0,50 takes the zero-deposit path.
+        ' The branch below takes any discount other than 0, including one below 1 such as 0,50.
         prezzocappuccio_riga = DataGridView1.Rows.Item(DataGridView1.RowCount - 1).Cells(5).Value - DataGridView1.Rows.Item(DataGridView1.RowCount - 1).Cells(7).Value
 
         '<<<<<<<<<<<<<<<<<<<<<<<<<<<<<<<<  IVA   >>>>>>>>>>>>>>>>>>>>>>>>>
         'ricalcolo se cappuccio <> 0
-        If Int(TextBox14.Text) <> 0 Then
+        If CDbl(TextBox14.Text) <> 0 Then
             'setto variabili per calcolare iva
             prezzo_riga = DataGridView1.Rows.Item(DataGridView1.RowCount - 1).Cells(4).Value
             prezzocappuccio_riga = DataGridView1.Rows.Item(DataGridView1.RowCount - 1).Cells(7).Value
@@ -147,7 +146,11 @@ errorHandlerQ:
             ComboBox5.SelectedItem = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(2).Value.ToString
             TextBox11.Text = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(3).Value.ToString
             TextBox12.Text = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(4).Value.ToString
-            ComboBox3.SelectedItem = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(6).Value.ToString
+            If DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(6).Value.ToString = "0" Then
+                ComboBox3.SelectedItem = "Esente"
+            Else
+                ComboBox3.SelectedItem = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(6).Value.ToString
+            End If
             TextBox14.Text = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value.ToString
             Button10.Visible = True
         End If
@@ -237,10 +240,18 @@ errorHandlerQ:
     ''' <summary>
     ''' Sets ARTIVA and shows the exempt-note controls when any line has rate 0. The loop stops at
     ''' the first such line. The Else branch resets the state on each pass before that. With no rows
-    ''' the loop does not run, and the previous state stays.
+    ''' the state is reset before the loop.
     ''' </summary>
     Private Sub controlloartiva()
         Dim i As Integer
+        If DataGridView1.RowCount = 0 Then
+            ARTIVA = 0
+            ComboBox6.Enabled = True
+            ComboBox6.Visible = False
+            TextBox13.Visible = False
+            Label17.Visible = False
+            Label18.Visible = False
+        End If
         For i = 0 To DataGridView1.RowCount - 1
             ' The cell may hold the integer 0 or a string, and the late-bound comparison matches
             ' either when it is numerically 0.
