@@ -105,8 +105,8 @@ Partial Public Class zInsDDT
 
         DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(1).Value * DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(4).Value
         Differenza = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value
-        ' Int truncates, so a TextBox14 value below 1 such as 0,50 takes the Else branch.
-        If Int(TextBox14.Text) <> 0 Then
+        ' Any discount other than 0, including one below 1 such as 0,50, takes this branch.
+        If CDbl(TextBox14.Text) <> 0 Then
 
 
             Dim ScrupolosoCalcolo As Double = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(4).Value
