@@ -52,10 +52,10 @@ Partial Public Class zInsDDT
         DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(5).Value = (DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(1).Value) * (DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(4).Value)  'IMPORTO
 
         divisore = (DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(5).Value) - (DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value)
-        ' Int truncates, so a down payment under 1, such as 0,50, takes the Else branch. An empty
+        ' Any amount other than 0, including one under 1 such as 0,50, takes this branch. An empty
         ' TextBox14 already fails at the conversion above, and the row added at the start stays
         ' partly filled.
-        If Int(TextBox14.Text) <> 0 Then
+        If CDbl(TextBox14.Text) <> 0 Then
             Dim costounitario, qtafatta, imponibile, ivaimp, qta As Double
             Dim iva As Integer
             Dim totale
@@ -87,9 +87,8 @@ Partial Public Class zInsDDT
             DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(8).Value = totale
 
         Else
-            ' Here the down payment is taken off each unit, and the per-unit amount is rounded
-            ' before multiplying by the quantity. Example: price 10, VAT 10, down payment 0,50,
-            ' qty 2: round(10 + 1 − 0,5) × 2 = 21.
+            ' Here the down payment is 0, and the per-unit amount is rounded before multiplying by
+            ' the quantity. Example: price 10, VAT 10, qty 2: round(10 + 1) × 2 = 22.
             DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(8).Value = Math.Round(DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(4).Value + (DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(4).Value * (DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(6).Value / 100)) - (DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value), 2, MidpointRounding.AwayFromZero) * DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(1).Value
         End If
 
@@ -129,8 +128,12 @@ exitsub:
             ComboBox5.SelectedItem = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(2).Value.ToString  'DESCRIZIONE
             TextBox11.Text = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(3).Value.ToString  'UNITA MISURA
             TextBox12.Text = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(4).Value.ToString  'P. UNITARIO
-            ' An exempt row gives ComboBox3 the value "0", not "Esente".
-            ComboBox3.SelectedItem = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(6).Value.ToString  'IVA
+            ' An exempt row holds 0, shown as "Esente".
+            If DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(6).Value.ToString = "0" Then
+                ComboBox3.SelectedItem = "Esente"
+            Else
+                ComboBox3.SelectedItem = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(6).Value.ToString  'IVA
+            End If
             TextBox14.Text = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value.ToString  'MODIFICA DEL 05/09/2014
 
             ' Button10 stays visible until a right click on the grid or clearing the note hides
@@ -211,11 +214,19 @@ exitsub:
 
     ''' <summary>
     ''' Sets ARTIVA to 1 and shows ComboBox6, TextBox13, Label17 and Label18 as soon as any row has
-    ''' VAT 0. Otherwise the last pass leaves ARTIVA 0 and hides them. An empty grid changes
-    ''' nothing.
+    ''' VAT 0. Otherwise the last pass, or with an empty grid the check before the loop, leaves
+    ''' ARTIVA 0 and hides them.
     ''' </summary>
     Private Sub controlloartiva()
         Dim r As Integer
+        If DataGridView1.RowCount = 0 Then
+            ARTIVA = 0
+            ComboBox6.Enabled = True
+            ComboBox6.Visible = False
+            TextBox13.Visible = False
+            Label17.Visible = False
+            Label18.Visible = False
+        End If
         For r = 0 To DataGridView1.RowCount - 1
             If DataGridView1.Rows(r).Cells(6).Value = "0" Then
                 ARTIVA = 1
