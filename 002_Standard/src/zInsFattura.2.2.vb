@@ -45,8 +45,8 @@ Partial Public Class zInsFattura
 
         DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(5).Value = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(1).Value * DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(4).Value
         Privo = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(5).Value - DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value
-        ' Int truncates, so a discount below 1, such as 0,50, also takes the Else branch.
-        If Int(TextBox14.Text) <> 0 Then
+        ' Any discount other than 0, including one below 1 such as 0,50, takes this branch.
+        If CDbl(TextBox14.Text) <> 0 Then
             IvaUni = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(9).Value
             ScontoVal = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value
             Iva = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(1).Value
@@ -166,9 +166,17 @@ gesterr:
 
     Private Sub controlloartiva()
         Dim z As Integer
+        If DataGridView1.RowCount = 0 Then
+            ARTIVA = 0
+            ComboBox6.Enabled = True
+            ComboBox6.Visible = False
+            TextBox13.Visible = False
+            Label17.Visible = False
+            Label18.Visible = False
+        End If
         For z = 0 To DataGridView1.RowCount - 1
-            ' The first line with rate "0" switches to manual VAT and ends the scan. On an empty
-            ' grid the loop does not run, so ARTIVA and the controls keep their previous state.
+            ' The first line with rate "0" switches to manual VAT and ends the scan. An empty grid
+            ' is reset before the loop.
             If DataGridView1.Rows(z).Cells(6).Value = "0" Then
                 ARTIVA = 1
                 ComboBox6.Enabled = False
