@@ -130,8 +130,8 @@ errHandler:
         ' Line amount before discount: cell 1 times cell 4, e.g. 2 × "12,50" = 25.
         DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(5).Value = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(1).Value * DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(4).Value
         i1 = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(5).Value - DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value
-        ' Only the integer part is tested, so a discount such as "0,50" takes the Else branch.
-        If Int(TextBox14.Text) <> 0 Then
+        ' Any discount other than 0, including one below 1 such as 0,50, takes this branch.
+        If CDbl(TextBox14.Text) <> 0 Then
             valoreimp = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(9).Value
             i3 = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value
             i2 = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(1).Value
@@ -145,7 +145,7 @@ errHandler:
             DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(8).Value = valoreimpu
         Else
             Double.TryParse(TextBox12.Text, deci)
-            deci = Math.Round(CDbl(deci), 3, MidpointRounding.AwayFromZero).ToString & devi
+            deci = Math.Round(CDbl(deci), 3, MidpointRounding.AwayFromZero)
             ' Here the discount is taken from the unit gross before multiplying by cell 1. With
             ' price 10, rate 22, discount 0, cell 1 = 2: (10 + 2.2 − 0) × 2 = 24.4.
             DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(8).Value = Math.Round(Math.Round((deci + (DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(9).Value * (DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(6).Value / 100))) - DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value, 2, MidpointRounding.AwayFromZero) * DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(1).Value, 2, MidpointRounding.AwayFromZero)
