@@ -67,9 +67,8 @@ Partial Public Class zInsFatturaR
             Dim Imponibile As Double = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(5).Value - DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value
 
 
-            ' Int truncates, so a discount below 1, such as 0,50, takes the Else branch. That
-            ' branch still subtracts cell 7.
-            If Int(TextBox14.Text) <> 0 Then 'se sconto ciclo
+            ' Any discount other than 0, including one below 1 such as 0,50, takes this branch.
+            If CDbl(TextBox14.Text) <> 0 Then 'se sconto ciclo
 
                 Dim Prezzo_arr As Double = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(9).Value 'prezzo senza decimali
                 Dim Sconto1 As Double = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value 'sconto
@@ -240,8 +239,15 @@ Partial Public Class zInsFatturaR
     End Sub
     Private Sub controlloartiva()
         ' Any zero-VAT line sets ARTIVA to 1, shows the extra fields and stops the loop. Each
-        ' non-zero row before it resets them. With no rows, the body never runs and the previous
-        ' state is kept.
+        ' non-zero row before it resets them. With no rows they are reset before the loop.
+        If DataGridView1.RowCount = 0 Then
+            ARTIVA = 0
+            ComboBox6.Enabled = True
+            ComboBox6.Visible = False
+            TextBox13.Visible = False
+            Label17.Visible = False
+            Label18.Visible = False
+        End If
         For e = 0 To DataGridView1.RowCount - 1
             If DataGridView1.Rows(e).Cells(6).Value = "0" Then
                 ARTIVA = 1
