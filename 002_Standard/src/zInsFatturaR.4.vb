@@ -306,7 +306,7 @@ Partial Public Class zInsFatturaR
         Dim valore2 As Double = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value
 
         '------------------------------ RICREAZIONE AL NETTO DELLO SCONTO
-        If Int(TextBox14.Text) <> 0 Then
+        If CDbl(TextBox14.Text) <> 0 Then
             Dim PREZZONETTO, QUANTITA, IMPONIBILENETTO, IMPOSTA As Double
             Dim IVA As Integer
             Dim TOTALENETTO As Object
@@ -325,7 +325,7 @@ Partial Public Class zInsFatturaR
             DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(8).Value = TOTALENETTO
         Else
             Double.TryParse(TextBox12.Text, sconto)
-            sconto = CDbl(Math.Round(sconto, 3, MidpointRounding.AwayFromZero).ToString & x)
+            sconto = Math.Round(sconto, 3, MidpointRounding.AwayFromZero)
             ' The per-unit gross is rounded to cents before being multiplied by cell 1, then
             ' rounded again. With 50, rate 22 and no discount: 61.00 * 2 = 122.00.
             DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(8).Value = Math.Round(Math.Round((sconto + (DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(4).Value * (DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(6).Value / 100)) - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value), 2, MidpointRounding.AwayFromZero) * (DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(1).Value), 2, MidpointRounding.AwayFromZero)
