@@ -60,9 +60,8 @@ Partial Public Class zInsOrdinazione
         ' late-bound conversion.
         DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(5).Value = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(1).Value * DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(4).Value
         prezzonetto = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(5).Value - DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value
-        ' Only the integer part of the discount decides the branch, so "0,50" takes the second
-        ' branch.
-        If Int(TextBox14.Text) <> 0 Then
+        ' Any discount other than 0, including one below 1 such as 0,50, takes this branch.
+        If CDbl(TextBox14.Text) <> 0 Then
             prezzounitario = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(9).Value
             scontoimporto = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value
             quantita = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(1).Value
@@ -80,7 +79,7 @@ Partial Public Class zInsOrdinazione
             ' quantity. For example, unit 10, VAT 20, discount 0 and quantity 3 give 12 * 3 = 36.
             Double.TryParse(TextBox12.Text, prezzounitario)
             'Modificato 08-07-2013 ---------------------------------------------------------------------------
-            prezzounitario = Math.Round(prezzounitario, 3, MidpointRounding.AwayFromZero).ToString & decimali
+            prezzounitario = Math.Round(prezzounitario, 3, MidpointRounding.AwayFromZero)
             'Modificato 08-07-2013 ---------------------------------------------------------------------------
             DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(8).Value = Math.Round(Math.Round((prezzounitario + (DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(9).Value * (DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(6).Value / 100))) - DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value, 2, MidpointRounding.AwayFromZero) * DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(1).Value, 2, MidpointRounding.AwayFromZero)
         End If
@@ -198,11 +197,18 @@ errore:
     End Sub
     ''' <summary>
     ''' ARTIVA ends as 1 when any line has VAT "0", because the loop stops at the first match.
-    ''' Otherwise the last line sets it to 0. With no lines the loop does not run and the previous
-    ''' state stays.
+    ''' Otherwise the last line sets it to 0. With no lines it is set to 0 before the loop.
     ''' </summary>
     Private Sub controlloartiva()
 
+        If DataGridView1.RowCount = 0 Then
+            ARTIVA = 0
+            ComboBox6.Enabled = True
+            ComboBox6.Visible = False
+            TextBox13.Visible = False
+            Label17.Visible = False
+            Label18.Visible = False
+        End If
         For i As Integer = 0 To DataGridView1.RowCount - 1
             If DataGridView1.Rows(i).Cells(6).Value = "0" Then
                 ARTIVA = 1
