@@ -188,9 +188,8 @@ ERRORE:
         Dim totalenoniva As Double = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(5).Value -
             DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value
 
-        ' Int truncates, so a discount below 1 such as 0,50 gives 0 and takes the branch without
-        ' discount.
-        If Int(TextBox14.Text) <> 0 Then
+        ' Any discount other than 0, including one below 1 such as 0,50, takes this branch.
+        If CDbl(TextBox14.Text) <> 0 Then
             'calcoli con sconto
             Dim prezzo As Double = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(9).Value
             Dim sconto As Double = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value
@@ -345,11 +344,18 @@ ERRORE:
     End Sub
     ''' <summary>
     ''' The first line with VAT rate 0 sets ARTIVA to 1, shows the exempt controls and stops the
-    ''' scan. Each earlier line resets them. With an empty grid the loop does not run and the
-    ''' previous state stays.
+    ''' scan. Each earlier line resets them. With an empty grid they are reset before the loop.
     ''' </summary>
     Private Sub controlloartiva()
 
+        If DataGridView1.RowCount = 0 Then
+            ARTIVA = 0
+            ComboBox6.Enabled = True
+            ComboBox6.Visible = False
+            TextBox13.Visible = False
+            Label17.Visible = False
+            Label18.Visible = False
+        End If
         For indexriga As Integer = 0 To DataGridView1.RowCount - 1
             ' An Integer 0 written by inserisciriga compares equal to "0" here.
             If DataGridView1.Rows(indexriga).Cells(6).Value = "0" Then
