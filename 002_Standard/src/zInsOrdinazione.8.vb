@@ -527,9 +527,9 @@ Partial Public Class zInsOrdinazione
         DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(1).Value * DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(4).Value
 
         tot = CDbl(DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value)
-        ' Only the integer part is tested, so a discount below 1 such as 0,50 takes the Else
-        ' branch. Int also throws if TextBox14 is empty.
-        If Int(TextBox14.Text) <> 0 Then
+        ' Any discount other than 0, including one below 1 such as 0,50, takes this branch.
+        ' CDbl throws if TextBox14 is empty.
+        If CDbl(TextBox14.Text) <> 0 Then
             val1 = CDbl(DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(4).Value)  'prezzo imponibile unitario
             valoreimponibile = CDbl(DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value)
             appo = CDbl(DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(1).Value)
