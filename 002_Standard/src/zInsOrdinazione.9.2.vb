@@ -102,8 +102,8 @@ Partial Public Class zInsOrdinazione
         Dim prezzotot As Double
         prezzotot = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value
 
-        ' Int truncates, so only a discount of at least 1 takes this branch.
-        If Int(TextBox14.Text) <> 0 Then
+        ' Any discount other than 0, including one below 1 such as 0,50, takes this branch.
+        If CDbl(TextBox14.Text) <> 0 Then
             prezzo = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(4).Value
             scontotot = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value
             quantità = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(1).Value
