@@ -113,9 +113,8 @@ Partial Public Class zInsPreventivo
             ' part in it.
             DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(5).Value = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(1).Value * DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(4).Value
             act = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(5).Value - DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value
-            ' Only the integer part is tested, so a discount below 1, such as 0,50, goes to the
-            ' Else branch.
-            If Int(TextBox14.Text) <> 0 Then
+            ' Any discount other than 0, including one below 1 such as 0,50, takes this branch.
+            If CDbl(TextBox14.Text) <> 0 Then
                 impricarichifinali = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(9).Value
                 scontoT1 = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value
                 moltiplicazioneprezzofinale = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(1).Value
@@ -133,9 +132,9 @@ Partial Public Class zInsPreventivo
             Else
                 Double.TryParse(TextBox12.Text, prezzo)
                 prezzo = Math.Round(prezzo, 3, MidpointRounding.AwayFromZero)
-                ' Here the discount comes off each unit before the multiplication by cell 1. For
-                ' example, price 10, rate 22, discount 0,50 and cell 1 = 2 give round(10 + 2,2 -
-                ' 0,5) = 11,7, and 11,7 times 2 = 23,4.
+                ' Here the discount is 0 and the unit amount is rounded before the multiplication by
+                ' cell 1. For example, price 10, rate 22 and cell 1 = 2 give round(10 + 2,2) = 12,2,
+                ' and 12,2 times 2 = 24,4.
                 DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(8).Value = Math.Round(Math.Round(prezzo + DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(9).Value * (DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(6).Value / 100) - DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value, 2, MidpointRounding.AwayFromZero) * DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(1).Value, 2, MidpointRounding.AwayFromZero)
             End If
             If Err.Number Then
