@@ -314,7 +314,7 @@ Partial Public Class zInsPreventivo
         FrazioneeURO = (DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value)
 
         'stabilisce se il valore  è o meno scontabile
-        If Int(TextBox14.Text) <> 0 Then
+        If CDbl(TextBox14.Text) <> 0 Then
 
             'presenza di Sconti
             Dim PrezzoCONsconto, variazione As Double
