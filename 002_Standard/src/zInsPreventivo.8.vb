@@ -347,7 +347,7 @@ Partial Public Class zInsPreventivo
         sottotot = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value
 
         'Sconta prodotto
-        If Int(TextBox14.Text) <> 0 Then
+        If CDbl(TextBox14.Text) <> 0 Then
 
             Dim provvisorio As Double
             Dim quantita, prezzounitario, sconto, pro As Double
@@ -371,7 +371,7 @@ Partial Public Class zInsPreventivo
         Else
 
             Double.TryParse(TextBox12.Text, originale)
-            originale = CDbl(Math.Round(originale, 3, MidpointRounding.AwayFromZero).ToString & ristr)
+            originale = Math.Round(originale, 3, MidpointRounding.AwayFromZero)
 
             ' Without a discount: unit price plus its VAT, minus cell 7, rounded to cents, then
             ' multiplied by the quantity and rounded again. Example: price 50, VAT 22, quantity 2
