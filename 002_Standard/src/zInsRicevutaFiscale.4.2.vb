@@ -106,7 +106,7 @@ ErrorHandler:
         ' Gross amount before discount and VAT: quantity × the 2-decimal price.
         DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(5).Value = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(1).Value * DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(4).Value
         NUMERONE = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(5).Value - DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value
-        If Int(TextBox14.Text) <> 0 Then
+        If CDbl(TextBox14.Text) <> 0 Then
             IMP2 = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(9).Value
             TOT2 = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value
             TOT1 = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(1).Value
