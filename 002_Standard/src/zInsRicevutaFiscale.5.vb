@@ -135,9 +135,8 @@ errore:
         DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(5).Value = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(1).Value * DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(4).Value '<--- Totale
         Dim totale As Double
         totale = (DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(5).Value) - DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value '<--- Totale
-        ' Int truncates, so only a discount of at least one whole unit takes this branch; smaller
-        ' ones go through the per-unit formula below.
-        If Int(TextBox14.Text) <> 0 Then
+        ' Any discount other than 0, including one below 1 such as 0,50, takes this branch.
+        If CDbl(TextBox14.Text) <> 0 Then
             Dim prezzo As Double
             Dim sconto As Double
             Dim quantita As Double
@@ -160,7 +159,7 @@ errore:
             DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(8).Value = risultato3 '<--- Totale
         Else
             Double.TryParse(TextBox12.Text, euro)
-            euro2 = Math.Round(euro, 3, MidpointRounding.AwayFromZero).ToString & eurozero
+            euro2 = Math.Round(euro, 3, MidpointRounding.AwayFromZero)
             ' Without a discount the gross unit price is rounded to cents first and then
             ' multiplied by the quantity, e.g. 10 at 22% for 3 pieces gives 12,20 × 3 = 36,60.
             DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(8).Value = Math.Round(Math.Round(euro2 + (DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(9).Value * (DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(6).Value / 100)) - DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value, 2, MidpointRounding.AwayFromZero) * DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(1).Value, 2, MidpointRounding.AwayFromZero) '<--- Totale
