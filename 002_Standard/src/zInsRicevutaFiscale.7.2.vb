@@ -324,8 +324,8 @@ Partial Public Class zInsRicevutaFiscale
         DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(1).Value * DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(4).Value
         importosenzasconto = CDbl(DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value)
 
-        ' Branches on the integer part of the discount text.
-        If Int(TextBox14.Text) <> 0 Then
+        ' Branches on the discount: any value other than 0 takes the first branch.
+        If CDbl(TextBox14.Text) <> 0 Then
             prezzoprovv = (DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(9).Value)
             scontoiva = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value
             quantita = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(1).Value
