@@ -275,8 +275,8 @@ Partial Public Class zInsRicevutaFiscale
         ' Cell 5 is quantity × unit price.
         DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(1).Value * DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(4).Value
         TOTALE = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value
-        ' Int truncates, so a discount below 1, such as 0,40, takes the Else branch.
-        If Int(TextBox14.Text) <> 0 Then
+        ' Any discount other than 0, including one below 1 such as 0,50, takes this branch.
+        If CDbl(TextBox14.Text) <> 0 Then
             PREZZOSCONTATO = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(9).Value
             RIDUCISCONTO = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value
             SCONTO = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(1).Value
