@@ -151,9 +151,8 @@ errore:
         DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value = CDbl(TextBox14.Text * 1) & punto
         DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(5).Value = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(1).Value * DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(4).Value
         totriga = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(5).Value - DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value
-        ' Int keeps only the integer part, so a discount below 1 also takes the Else branch, where
-        ' column 7 is subtracted per unit before multiplying by the quantity.
-        If Int(TextBox14.Text) <> 0 Then
+        ' Any discount other than 0, including one below 1 such as 0,50, takes this branch.
+        If CDbl(TextBox14.Text) <> 0 Then
             ' aggiorno lo sconto calcolato nella riga successiva
             imoninclsc = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(9).Value
             scontonrig = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value
@@ -173,7 +172,7 @@ errore:
 
             ' senza nessuno sconto lascio i 3 decimali e migliora il calcolo totali fattura
             Double.TryParse(TextBox12.Text, untot)
-            untot = Math.Round(untot, 3, MidpointRounding.AwayFromZero).ToString & punto
+            untot = Math.Round(untot, 3, MidpointRounding.AwayFromZero)
 
             ' Gross amount with no discount: unit 10, VAT 20 and quantity 3 give round(10 + 10 *
             ' 0,2 - 0, 2) * 3 = 36,00. The unit gross is rounded before multiplying, so the line
@@ -291,10 +290,17 @@ errore:
     End Sub
     ''' <summary>
     ''' ARTIVA becomes 1 and the extra fields are shown as soon as any row has rate "0"; otherwise
-    ''' each row sets it back to 0. With no rows the loop never runs, so ARTIVA and the controls
-    ''' keep their previous state.
+    ''' each row sets it back to 0. With no rows ARTIVA is 0 and the fields are hidden.
     ''' </summary>
     Private Sub controlloartiva()
+        If DataGridView1.RowCount = 0 Then
+            ARTIVA = 0
+            ComboBox6.Enabled = True
+            ComboBox6.Visible = False
+            TextBox13.Visible = False
+            Label17.Visible = False
+            Label18.Visible = False
+        End If
         For i As Integer = 0 To (DataGridView1.RowCount - 1)
             If DataGridView1.Rows(i).Cells(6).Value = "0" Then
                 ARTIVA = 1
