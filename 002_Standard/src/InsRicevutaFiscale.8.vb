@@ -419,7 +419,7 @@ Partial Public Class InsRicevutaFiscale
             Me.DataGridView1.Rows(Me.DataGridView1.CurrentRow.Index).Cells(8).Value = unitarioo
         Else
             Double.TryParse(Me.TextBox12.Text, valore)
-            valore = Math.Round(valore, 3, MidpointRounding.AwayFromZero).ToString & vfxiva
+            valore = Math.Round(valore, 3, MidpointRounding.AwayFromZero)
             ' Without a discount the total is the unit price plus VAT on the three-decimal unit in
             ' cell 9, times the quantity: 50 at 22% for 2 pieces gives (50 + 11 - 0) * 2 = 122.00.
             Me.DataGridView1.Rows(Me.DataGridView1.CurrentRow.Index).Cells(8).Value = Math.Round(Math.Round((valore + (Me.DataGridView1.Rows(Me.DataGridView1.CurrentRow.Index).Cells(9).Value * (Me.DataGridView1.Rows(Me.DataGridView1.CurrentRow.Index).Cells(6).Value / 100))) - Me.DataGridView1.Rows(Me.DataGridView1.CurrentRow.Index).Cells(7).Value, 2, MidpointRounding.AwayFromZero) * Me.DataGridView1.Rows(Me.DataGridView1.CurrentRow.Index).Cells(1).Value, 2, MidpointRounding.AwayFromZero)
