@@ -388,7 +388,7 @@ Partial Public Class zInsFattura
         Else
             Double.TryParse(Me.TextBox12.Text, N)
 
-            N = Math.Round(N, 3, MidpointRounding.AwayFromZero).ToString & a
+            N = Math.Round(N, 3, MidpointRounding.AwayFromZero)
             ' Price 50, VAT 22, discount 0 and quantity 2 give round(50 + 11 - 0, 2) * 2 = 122.00.
             Me.DataGridView1.Rows.Item(Me.DataGridView1.CurrentRow.Index).Cells(8).Value = Math.Round(Math.Round(((N) + (Me.DataGridView1.Rows.Item(Me.DataGridView1.CurrentRow.Index).Cells(9).Value * (Me.DataGridView1.Rows.Item(Me.DataGridView1.CurrentRow.Index).Cells(6).Value / 100))) - (Me.DataGridView1.Rows.Item(Me.DataGridView1.CurrentRow.Index).Cells(7).Value), 2, MidpointRounding.AwayFromZero) * Me.DataGridView1.Rows.Item(Me.DataGridView1.CurrentRow.Index).Cells(1).Value, 2, MidpointRounding.AwayFromZero)
         End If
