@@ -329,7 +329,7 @@ errHandler:
         Dim nn2 As Double
 
         nn1 = TextBox14.Text
-        nn2 = TextBox12.Text
+        nn2 = TextBox12.Text * 1 * TextBox10.Text
 
         If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And nn1 <= nn2 Then
             Button5.Enabled = True
