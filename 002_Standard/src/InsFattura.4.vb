@@ -342,8 +342,8 @@ ErrorHandler:
         Dim totale As Double
         On Error Resume Next
         totalemerce = CDbl(TextBox14.Text)
-        ' Here too TextBox14 is compared with the price alone, without the quantity.
-        totale = CDbl(TextBox12.Text)
+        ' Here too TextBox14 is compared with the price times the quantity.
+        totale = CDbl(TextBox12.Text) * 1 * CDbl(TextBox10.Text)
         If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" Then
             If totalemerce <= totale Or totale < 0 Then
                 Button5.Enabled = True
