@@ -381,7 +381,7 @@ errore:
         Dim dSconto As Double
         Dim dTotale As Double
         dSconto = CDbl(TextBox14.Text)
-        dTotale = CDbl(TextBox12.Text)
+        dTotale = CDbl(TextBox12.Text) * 1 * CDbl(TextBox10.Text)
 
         If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And dSconto <= dTotale Then
             Button5.Enabled = True
