@@ -276,7 +276,7 @@ errore:
     Private Sub ComboBox3_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboBox3.SelectedIndexChanged
         On Error Resume Next
         Dim ridotto As Double = CDbl(TextBox14.Text)
-        Dim IMPONIBILEmerce As Double = CDbl(TextBox12.Text)
+        Dim IMPONIBILEmerce As Double = CDbl(TextBox12.Text) * 1 * CDbl(TextBox10.Text)
 
         If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And ridotto <= IMPONIBILEmerce Then
             Button5.Enabled = True
