@@ -355,7 +355,7 @@ err_:   If Err.Number <> 0 Then
         Dim sconto As Double
         sconto = CDbl(TextBox14.Text)
         Dim prezzo As Double
-        prezzo = CDbl(TextBox12.Text)
+        prezzo = CDbl(TextBox12.Text) * 1 * CDbl(TextBox10.Text)
 
         If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And _
             ComboBox2.Text <> "" And ComboBox3.Text <> "" And sconto <= prezzo Then
