@@ -266,7 +266,7 @@ errhandler:
     Private Sub ComboBox3_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboBox3.SelectedIndexChanged
         On Error Resume Next
         Dim importoTotaleDaControllare As Double = TextBox14.Text
-        Dim totaleConcorrente As Double = TextBox12.Text
+        Dim totaleConcorrente As Double = (TextBox12.Text) * 1 * TextBox10.Text
         If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And importoTotaleDaControllare <= totaleConcorrente Then
             Button5.Enabled = True
         Else
