@@ -372,6 +372,7 @@ Gestione_Errore:
         On Error GoTo Gestione_Errore
         Dim listino As Double = TextBox14.Text
         Dim netto As Double = TextBox12.Text
+        If TextBox10.Text <> "" Then netto = netto * 1.0 * TextBox10.Text
 
         If (TextBox10.Text <> "") And (TextBox11.Text <> "") And (TextBox12.Text <> "") And (TextBox14.Text <> "") And (ComboBox2.Text <> "") And (ComboBox3.Text <> "") And ((listino <= netto) Or (netto < 0.0)) Then
             Button5.Enabled = True
