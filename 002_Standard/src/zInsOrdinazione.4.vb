@@ -322,7 +322,7 @@ Err_Handler:
         Dim Marg As Double
         Dim Total_fin As Double
         Marg = TextBox14.Text
-        Total_fin = TextBox12.Text
+        Total_fin = TextBox12.Text * 1 * TextBox10.Text
         If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And Marg <= Total_fin Then
             Button5.Enabled = True
         Else
