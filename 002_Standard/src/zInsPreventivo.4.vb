@@ -336,7 +336,7 @@ errore:
         On Error Resume Next
         Dim ScontoInput As Double = TextBox14.Text
 
-        Dim Totale As Double = TextBox12.Text
+        Dim Totale As Double = TextBox12.Text * 1 * TextBox10.Text
 
         If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And ScontoInput <= Totale Then
             Button5.Enabled = True
