@@ -290,7 +290,7 @@ fine:
     Private Sub ComboBox3_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboBox3.SelectedIndexChanged
         On Error Resume Next
         Dim rrp As Double = CDbl(TextBox14.Text)
-        Dim rnp As Double = CDbl(TextBox12.Text)
+        Dim rnp As Double = CDbl(TextBox12.Text) * 1 * CDbl(TextBox10.Text)
         If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And rrp <= rnp Then
             Button5.Enabled = True
         Else
