@@ -11,9 +11,17 @@ Partial Public Class InsFattura
 
     ''' <summary>
     ''' ARTIVA ends as 1 and the extra VAT controls are shown if any row has "0" in column 6.
-    ''' Otherwise it is 0 and they are hidden. An empty grid leaves everything as it was.
+    ''' Otherwise, an empty grid included, it is 0 and they are hidden.
     ''' </summary>
     Private Sub controlloartiva()
+        If DataGridView1.RowCount = 0 Then
+            ARTIVA = 0
+            ComboBox6.Enabled = True
+            ComboBox6.Visible = False
+            TextBox13.Visible = False
+            Label17.Visible = False
+            Label18.Visible = False
+        End If
         For a As Integer = 0 To DataGridView1.RowCount - 1
             If DataGridView1.Rows(a).Cells(6).Value = "0" Then
 
