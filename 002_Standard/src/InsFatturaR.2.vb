@@ -122,8 +122,15 @@ Partial Public Class InsFatturaR
     End Sub
     Private Sub controlloartiva()
         ' Any zero-VAT line sets ARTIVA to 1, shows the extra fields and stops the loop. Each
-        ' non-zero row before it resets them. With no rows, the body never runs and the previous
-        ' state is kept.
+        ' non-zero row before it resets them. With no rows they are reset before the loop.
+        If DataGridView1.RowCount = 0 Then
+            ARTIVA = 0
+            ComboBox6.Enabled = True
+            ComboBox6.Visible = False
+            TextBox13.Visible = False
+            Label17.Visible = False
+            Label18.Visible = False
+        End If
         For e = 0 To DataGridView1.RowCount - 1
             If DataGridView1.Rows(e).Cells(6).Value = "0" Then
                 ARTIVA = 1
