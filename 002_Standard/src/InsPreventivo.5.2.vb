@@ -93,12 +93,19 @@ gestioneerrore:
     End Sub
     ''' <summary>
     ''' Sets ARTIVA to 1 and shows the exemption controls as soon as one row has VAT text "0";
-    ''' otherwise ARTIVA ends at 0 with them hidden. With no rows the loop does not run, and the
-    ''' previous state stays.
+    ''' otherwise, with no rows too, ARTIVA ends at 0 with them hidden.
     ''' </summary>
     Private Sub controlloartiva()
         Dim w As Integer = 0
 
+        If DataGridView1.RowCount = 0 Then
+            ARTIVA = 0
+            ComboBox6.Enabled = True
+            ComboBox6.Visible = False
+            TextBox13.Visible = False
+            Label17.Visible = False
+            Label18.Visible = False
+        End If
         For i As Integer = w To DataGridView1.RowCount - 1
             If DataGridView1.Rows(i).Cells(6).Value = "0" Then
                 ARTIVA = 1
