@@ -4,11 +4,19 @@ Partial Public Class InsRicevutaFiscale
 
     Dim Immediata As Integer
     ''' <summary>
-    ''' ARTIVA ends as 1 as soon as any row has "0" in column 6, and as 0 only if no row does. With
-    ''' no rows, nothing is changed.
+    ''' ARTIVA ends as 1 as soon as any row has "0" in column 6, and as 0 only if no row does,
+    ''' with no rows too.
     ''' </summary>
     Private Sub controlloartiva()
         Dim r As Integer
+        If DataGridView1.RowCount = 0 Then
+            ARTIVA = 0
+            ComboBox6.Enabled = True
+            ComboBox6.Visible = False
+            TextBox13.Visible = False
+            Label17.Visible = False
+            Label18.Visible = False
+        End If
         For r = 0 To DataGridView1.RowCount - 1
             If DataGridView1.Rows(r).Cells(6).Value = "0" Then
                 ARTIVA = 1
