@@ -10,11 +10,19 @@ Partial Public Class zInsFattura
 
     ''' <summary>
     ''' ARTIVA ends as 1 if any row has "0" in column 6, because the loop exits on the first such
-    ''' row. Otherwise it takes the value of the last row checked. On an empty grid the loop never
-    ''' runs, so ARTIVA and the VAT controls keep their previous state.
+    ''' row. Otherwise it takes the value of the last row checked. On an empty grid ARTIVA is 0 and
+    ''' the VAT controls are hidden.
     ''' </summary>
     Private Sub controlloartiva() 'controlla se almanco una riga è senza iva
         Dim Controllo As Integer = 0
+        If DataGridView1.RowCount = 0 Then
+            ARTIVA = 0
+            ComboBox6.Enabled = True
+            ComboBox6.Visible = False
+            TextBox13.Visible = False
+            Label17.Visible = False
+            Label18.Visible = False
+        End If
         For Controllo = 0 To DataGridView1.RowCount - 1 Step 1
             If DataGridView1.Rows(Controllo).Cells(6).Value = "0" Then
                 'attivo iva forze e tolgo qualsiiasi iva altra
