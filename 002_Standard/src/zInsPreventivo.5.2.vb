@@ -109,8 +109,16 @@ WheelMouseDown_Error:
 
     Private Sub controlloartiva()
         ' The loop stops at the first line whose tax cell is "0" and leaves the extra tax controls
-        ' shown. Otherwise the last line sets the state. With no lines, the controls keep whatever
-        ' state they had before.
+        ' shown. Otherwise the last line sets the state. With no lines, it is reset before the
+        ' loop.
+        If DataGridView1.RowCount = 0 Then
+            ARTIVA = 0
+            ComboBox6.Enabled = True
+            ComboBox6.Visible = False
+            TextBox13.Visible = False
+            Label17.Visible = False
+            Label18.Visible = False
+        End If
         For n As Integer = 0 To DataGridView1.RowCount - 1
             If DataGridView1.Rows(n).Cells(6).Value = "0" Then
                 ARTIVA = 1
