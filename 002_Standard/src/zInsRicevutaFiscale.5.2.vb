@@ -91,8 +91,15 @@ gestione:
     Private Sub controlloartiva()
         Dim i As Integer = 0
         ' The loop stops at the first row whose rate is "0", leaving ARTIVA at 1. Otherwise the
-        ' last row leaves it at 0. With no rows the body never runs, so ARTIVA and the controls
-        ' keep their previous state.
+        ' last row leaves it at 0. With no rows ARTIVA is 0 and the controls are hidden.
+        If DataGridView1.RowCount = 0 Then
+            ARTIVA = 0
+            ComboBox6.Enabled = True
+            ComboBox6.Visible = False
+            TextBox13.Visible = False
+            Label17.Visible = False
+            Label18.Visible = False
+        End If
         Do Until i > DataGridView1.RowCount - 1
             If DataGridView1.Rows(i).Cells(6).Value = "0" Then
                 ARTIVA = 1
