@@ -7,10 +7,18 @@ Partial Public Class zInsRicevutaFiscale
 
     Private Sub controlloartiva()
         Dim ass As Integer = 0
+        If DataGridView1.RowCount = 0 Then
+            ARTIVA = 0
+            ComboBox6.Enabled = True
+            ComboBox6.Visible = False
+            TextBox13.Visible = False
+            Label17.Visible = False
+            Label18.Visible = False
+        End If
         For i As Integer = ass To DataGridView1.RowCount - 1
             ' The loop stops at the first row whose seventh cell is "0", so ARTIVA = 1 if any row
             ' has it; only when no row has it does the last row leave ARTIVA = 0. With an empty
-            ' grid the loop does not run and ARTIVA and the controls keep their previous state.
+            ' grid ARTIVA is 0 and the controls are hidden, set before the loop.
             If DataGridView1.Rows(i).Cells(6).Value = "0" Then
                 ARTIVA = 1
                 ComboBox6.Enabled = False
