@@ -201,9 +201,9 @@ Partial Public Class InsRicevutaFiscale
                     RIGHEfatte = RIGHEfatte + 1
                 Else
                     ' This is the number of chunks for a long description. A 50-character text
-                    ' gives Int(50 / 36) + 1 = 2 chunks, 35 characters then 15, each on its own
+                    ' gives Int(50 / 35) + 1 = 2 chunks, 35 characters then 15, each on its own
                     ' line.
-                    FF1 = Int(DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length / 36) + 1
+                    FF1 = Int(DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length / 35) + 1
                     Rigo = 0
                     For IndexRighe As Integer = 0 To FF1 - 1
                         If DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length > (((IndexRighe + 1) * 35)) Then
