@@ -293,8 +293,8 @@ PrintDocument1.PrintPage
                 Else
                     Dim CONDIZIONE As Integer
                     ' This is the number of 35-character chunks. An 80-character description gives
-                    ' Int(80 / 36) + 1 = 3 chunks of 35, 35 and 10 characters.
-                    CONDIZIONE = Int(DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length / 36) + 1
+                    ' Int(80 / 35) + 1 = 3 chunks of 35, 35 and 10 characters.
+                    CONDIZIONE = Int(DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length / 35) + 1
                     Dim LENGTHstringa As Integer
                     LENGTHstringa = 0
                     Dim appII As Integer
