@@ -201,10 +201,10 @@ Partial Public Class zInsRicevutaFiscale
                     RIGHEfatte = RIGHEfatte + 1
                 Else
                     ' A description of 35 characters or more is drawn in 35-character chunks, one
-                    ' slot each. For 80 characters this gives Int(80/36)+1 = 3 chunks: 0-34, 35-69
+                    ' slot each. For 80 characters this gives Int(80/35)+1 = 3 chunks: 0-34, 35-69
                     ' and a last chunk of k = 10. y moves on twice, so the amounts and code below
                     ' land on the last chunk's slot.
-                    righedaassegnare = Int((DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length) / 36) + 1
+                    righedaassegnare = Int(DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length / 35) + 1
                     k = 0
                     For f = 0 To righedaassegnare - 1
                         If DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length > ((f + 1) * 35) Then
