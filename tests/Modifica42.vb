@@ -120,26 +120,13 @@ Public Class Modifica42
         Documenti.Prova(remota, Sub(principale, messaggi)
                                     Documenti.Emesso(principale, messaggi, "Ordinazione", remota)
                                     Dim ordine As Form = Documenti.Rivedi(principale, "ToolStripMenuItem58", If(remota, "zRevOrdinazione", "RevOrdinazione"), "Lenti Srl (Bianchi Mario)", "CheckBox5")
-                                    RigaScontata(ordine, "2", "Lenti", "12,35", "22", "0")
-                                    RigaScontata(ordine, "2", "Montatura", "20,00", "22", "0,50")
+                                    Riga(ordine, "2", "Lenti", "12,35", "22", "0")
+                                    Riga(ordine, "2", "Montatura", "20,00", "22", "0,50")
                                     Dim righe As DataGridView = Casella(ordine, "DataGridView1")
                                     Assert.AreEqual(5, righe.RowCount, String.Join(" / ", messaggi))
                                     Assert.AreEqual({30.14, 48.19}, {CDbl(righe.Rows(3).Cells(8).Value), CDbl(righe.Rows(4).Cells(8).Value)}, String.Join(" / ", messaggi))
                                     Assert.AreEqual(0, messaggi.Count, String.Join(" / ", messaggi))
                                 End Sub, DialogResult.No)
-    End Sub
-
-    ' One row typed into the document's row boxes as Programma.Riga types it, with the discount
-    ' sconto, then "Inserisci riga".
-    Private Shared Sub RigaScontata(ByVal form As Form, ByVal quantita As String, ByVal descrizione As String, ByVal prezzo As String, ByVal iva As String, ByVal sconto As String)
-        Scegli(form, "ComboBox2", 0)
-        Casella(form, "TextBox10").Text = quantita
-        Casella(form, "TextBox11").Text = descrizione
-        Casella(form, "TextBox12").Text = prezzo
-        Dim aliquote As ComboBox = Casella(form, "ComboBox3")
-        aliquote.SelectedIndex = aliquote.Items.Cast(Of Object).Select(Function(v) v.ToString()).ToList().IndexOf(iva)
-        Casella(form, "TextBox14").Text = sconto
-        Clic(form, "Button5")
     End Sub
 
     ' Modifica Magazzino: a warehouse saved; with the list reloaded and nothing picked, its fields

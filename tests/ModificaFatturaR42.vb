@@ -23,8 +23,8 @@ Public Class ModificaFatturaR42
         Dim principale As Standard.Principale = Accedi(messaggi)
         Try
             Dim form As Form = Apri(principale, remoto, messaggi)
-            NuovaRiga(form, "2", "Montatura", "12,5", "0")
-            NuovaRiga(form, "2", "Astuccio", "10", "0,5")
+            Riga(form, "2", "Montatura", "12,5", "22", "0")
+            Riga(form, "2", "Astuccio", "10", "22", "0,5")
             Dim righe As DataGridView = Casella(form, "DataGridView1")
             Assert.AreEqual("30,50|23,79", righe.Rows(1).Cells(8).Value & "|" & righe.Rows(2).Cells(8).Value)
             Assert.AreEqual("245,00|0,50|298,29|298,29", Totali(form))
@@ -151,19 +151,6 @@ Public Class ModificaFatturaR42
         Fatture.ScegliDocumento(form)
         Return form
     End Function
-
-    ' A row typed in the row boxes (the first unit, quantity, description, price, 22 %, discount), then
-    ' Inserisci riga.
-    Private Shared Sub NuovaRiga(ByVal form As Form, ByVal quantita As String, ByVal descrizione As String, ByVal prezzo As String, ByVal sconto As String)
-        Scegli(form, "ComboBox2", 0)
-        Casella(form, "TextBox10").Text = quantita
-        Casella(form, "TextBox11").Text = descrizione
-        Casella(form, "TextBox12").Text = prezzo
-        Dim aliquote As ComboBox = Casella(form, "ComboBox3")
-        aliquote.SelectedIndex = aliquote.Items.Cast(Of Object).Select(Function(v) v.ToString()).ToList().IndexOf("22")
-        Casella(form, "TextBox14").Text = sconto
-        Clic(form, "Button5")
-    End Sub
 
     ' The 22 % row of the VAT summary (taxable, discount, total) and the invoice's total.
     Private Shared Function Totali(ByVal form As Form) As String

@@ -23,7 +23,7 @@ Public Class ModificaPreventivo42
         Prova(remota, Sub(preventivo)
                           Cambia(preventivo, 0, "50,00", "0,50")
                           Assert.AreEqual("121,39", Cella(preventivo, 0))
-                          Nuova(preventivo, "2", "10,00", "0,50")
+                          Riga(preventivo, "2", "Lenti", "10,00", "22", "0,50")
                           Assert.AreEqual("23,79", Cella(preventivo, 2))
                           Assert.AreEqual("150,38", CType(Casella(preventivo, "DataGridView3"), DataGridView).Rows(0).Cells(1).Value)
                       End Sub)
@@ -43,7 +43,7 @@ Public Class ModificaPreventivo42
 
     Private Shared Sub ScontoZero(ByVal remota As Boolean)
         Prova(remota, Sub(preventivo)
-                          Nuova(preventivo, "1", "12,50", "0")
+                          Riga(preventivo, "1", "Lenti", "12,50", "22", "0")
                           Assert.AreEqual("15,25", Cella(preventivo, 2))
                           Cambia(preventivo, 0, "12,50", "0")
                           Assert.AreEqual("30,50", Cella(preventivo, 0))
@@ -121,18 +121,6 @@ Public Class ModificaPreventivo42
         Casella(preventivo, "TextBox12").Text = prezzo
         Casella(preventivo, "TextBox14").Text = sconto
         Clic(preventivo, "Button2")
-    End Sub
-
-    ' A row of quantita Lenti at prezzo and 22% less sconto typed, then "Inserisci riga" (Button5).
-    Private Shared Sub Nuova(ByVal preventivo As Form, ByVal quantita As String, ByVal prezzo As String, ByVal sconto As String)
-        Scegli(preventivo, "ComboBox2", 0)
-        Casella(preventivo, "TextBox10").Text = quantita
-        Casella(preventivo, "TextBox11").Text = "Lenti"
-        Casella(preventivo, "TextBox12").Text = prezzo
-        Dim aliquote As ComboBox = Casella(preventivo, "ComboBox3")
-        aliquote.SelectedIndex = aliquote.Items.Cast(Of Object).Select(Function(v) v.ToString()).ToList().IndexOf("22")
-        Casella(preventivo, "TextBox14").Text = sconto
-        Clic(preventivo, "Button5")
     End Sub
 
     ' The total with VAT (cell 8) of the row riga, as the grid shows it.

@@ -381,17 +381,17 @@ Friend Module Programma
     End Sub
 
     ' One row typed into the document's row boxes (quantity, description, unit price, and the VAT
-    ' and no discount where the form shows them) with the first unit of measure, then "Inserisci
-    ' riga".
-    Sub Riga(ByVal form As Form, ByVal quantita As String, ByVal descrizione As String, ByVal prezzo As String, ByVal iva As String)
+    ' and the discount, none unless given, where the form shows them) with the first unit of
+    ' measure, then "Inserisci riga".
+    Sub Riga(ByVal form As Form, ByVal quantita As String, ByVal descrizione As String, ByVal prezzo As String, ByVal iva As String, Optional ByVal sconto As String = "0,00")
         Scegli(form, "ComboBox2", 0)
         Casella(form, "TextBox10").Text = quantita
         Casella(form, "TextBox11").Text = descrizione
         Casella(form, "TextBox12").Text = prezzo
         Dim aliquote As ComboBox = Casella(form, "ComboBox3")
         If aliquote.Visible Then aliquote.SelectedIndex = aliquote.Items.Cast(Of Object).Select(Function(v) v.ToString()).ToList().IndexOf(iva)
-        Dim sconto As TextBox = Casella(form, "TextBox14")
-        If sconto.Visible Then sconto.Text = "0,00"
+        Dim casellaSconto As TextBox = Casella(form, "TextBox14")
+        If casellaSconto.Visible Then casellaSconto.Text = sconto
         Clic(form, "Button5")
     End Sub
 
