@@ -329,12 +329,9 @@ Public Class Vendite
         AddHandler timer.Tick, Sub()
                                    For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
                                        If f.Visible AndAlso f.Text = "Seleziona Logo" Then
-                                           ' A showing is counted when its name box is still empty; one that has not taken
-                                           ' the Open press yet holds the name and is answered again.
-                                           Dim nome As ComboBox = f.Controls.OfType(Of ComboBox).First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso (c.Text = "" OrElse c.Text = immagine))
-                                           If nome.Text = "" Then dialoghi += 1
-                                           nome.Text = immagine
-                                           f.Controls.OfType(Of Button).Single(Function(b) b.Text = "Open").PerformClick()
+                                           ' Each showing counted once: an answered one holds OK until it closes.
+                                           If f.DialogResult = DialogResult.None Then dialoghi += 1
+                                           RispondiDialogo(f, immagine)
                                        End If
                                    Next
                                End Sub
