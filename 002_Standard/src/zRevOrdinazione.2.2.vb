@@ -182,7 +182,7 @@ Instr_error:
         Dim cmdUsers As New MySqlCommand(sql, objConnection)
         ' The code is passed as a parameter, so it is never spliced into the SQL text.
         cmdUsers.Parameters.AddWithValue("@CodInterno", ComboBoxString)
-        Dim readerUsers As MySqlDataReader
+        Dim readerUsers As MySqlDataReader = Nothing
         readerUsers = cmdUsers.ExecuteReader()
         ' If no material has this code, Read finds no row, Item raises an error, and control jumps
         ' to Instr_error.
@@ -199,6 +199,12 @@ Instr_error:
         If Err.Number Then
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             System.IO.File.AppendAllText(Application.StartupPath & "\Error.log", DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
+            If readerUsers IsNot Nothing AndAlso Not readerUsers.IsClosed Then
+                readerUsers.Close()
+            End If
+            If objConnection.State = ConnectionState.Open Then
+                objConnection.Close()
+            End If
             Exit Sub
         End If
     End Sub
