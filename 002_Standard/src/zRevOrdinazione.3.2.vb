@@ -102,10 +102,13 @@ Partial Public Class zRevOrdinazione
         datao.Parameters.AddWithValue("@Anno", ComboBox1.Text)
         Dim datar As MySqlDataReader
         datar = datao.ExecuteReader()
-        datar.Read()
         Dim Nff As Integer
-        Nff = datar.GetValue(0)
-        datar.Close()
+        Try
+            datar.Read()
+            Nff = datar.GetValue(0)
+        Finally
+            datar.Close()
+        End Try
         ' When TextBox1 is empty, GIORNO keeps whatever value it already held. Text that is not a
         ' whole number makes CInt raise an error.
         If TextBox1.Text <> "" Then
