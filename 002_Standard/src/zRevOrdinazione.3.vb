@@ -39,12 +39,14 @@ Partial Public Class zRevOrdinazione
         If objConnection.State = ConnectionState.Open Then objConnection.Close()
         Exit Sub
 ' On any error, a message is shown and one line is appended to Error.log in the startup folder.
-' The connection is left as it was.
+' The reader and the connection are closed.
 Err_:
         If Err.Number <> 0 Then
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString() & vbNewLine & "Contattare il Fornitore del Software per segnalare l'errore.")
             System.IO.File.AppendAllText(Application.StartupPath & "\Error.log", DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbNewLine)
         End If
+        If Not Rec Is Nothing AndAlso Not Rec.IsClosed Then Rec.Close()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
     End Sub
 
     Private Sub riempidaticlienti()
@@ -129,6 +131,9 @@ Err_:
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString() & vbNewLine & "Contattare il Fornitore del Software per segnalare l'errore.")
             System.IO.File.AppendAllText(Application.StartupPath & "\Error.log", DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbNewLine)
         End If
+        If Not Rec Is Nothing AndAlso Not Rec.IsClosed Then Rec.Close()
+        If Not Rec1 Is Nothing AndAlso Not Rec1.IsClosed Then Rec1.Close()
+        If objConnectionbis.State = ConnectionState.Open Then objConnectionbis.Close()
 
     End Sub
 
