@@ -56,7 +56,9 @@ Partial Public Class zRevOrdinazione
         ' With a logo, the company lines go below it in the small bold font. Without one, they
         ' start at the top in the larger font.
         If File.Exists(NomeFileLogoDitta) Then
-            e.Graphics.DrawImage(Image.FromFile(NomeFileLogoDitta), 40, 10, 200, 100)
+            Dim ImgLogo As Image = Image.FromFile(NomeFileLogoDitta)
+            e.Graphics.DrawImage(ImgLogo, 40, 10, 200, 100)
+            ImgLogo.Dispose()
 
             index = rQ1(1).ToString
             e.Graphics.DrawString(index, FontTitolo, Brushes.Black, 40, 111) ' Nome Ditta
@@ -488,9 +490,9 @@ Partial Public Class zRevOrdinazione
 
             e.Graphics.DrawString(Pericolo1 & myprezzo, Fonttesto, Brushes.Black, 90 - Int(StringaTotaleDocumento.ToString.Length * 5) + Qa, 807)   ' imponibile
 
-            ' Multiplying by 1 forces the surcharge text to a number. An empty or non-numeric box
-            ' raises an error that jumps to L0, and the page stops there.
-            StampaImponibile = Pericolo1 - TotaleImponibile + (TextBox15.Text * 1) + (TextBox16.Text * 1) + (TextBox17.Text * 1) '- turbativa
+            ' Multiplying by 1 forces the surcharge text to a number. An empty box counts as 0; a
+            ' non-numeric box raises an error that jumps to L0, and the page stops there.
+            StampaImponibile = Pericolo1 - TotaleImponibile + If(TextBox15.Text = "", 0, TextBox15.Text * 1) + If(TextBox16.Text = "", 0, TextBox16.Text * 1) + If(TextBox17.Text = "", 0, TextBox17.Text * 1) '- turbativa
             StringaTotaleDocumento = StampaImponibile.ToString.Substring(0, StampaImponibile.ToString.IndexOf(",") + 2)
             If UBound(Split(StampaImponibile, ",")) = 1 Then
 
@@ -634,9 +636,21 @@ L0:
                    "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim myPath As String = Application.StartupPath & "\" & "Error.log"
             System.IO.File.AppendAllText(myPath, DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
+            If rQ1 IsNot Nothing AndAlso Not rQ1.IsClosed Then rQ1.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
+            STARTC = 0
+            ENDC = 0
+            NumPagParziale = 1
+            RIGHEfatte = 0
 
         Else
 
         End If
+        FontParagrafo.Dispose()
+        Fonttesto.Dispose()
+        FontNomeDitta.Dispose()
+        FontIntestazione.Dispose()
+        FontDestinatario.Dispose()
+        FontTitolo.Dispose()
     End Sub
 End Class
