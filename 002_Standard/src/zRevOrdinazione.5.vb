@@ -96,6 +96,7 @@ Partial Public Class zRevOrdinazione
 
 errore:
         If Err.Number <> 0 Then
+            If objConnection.State <> ConnectionState.Closed Then objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbNewLine & "Contattare il Fornitore del Software per segnalare l'errore.")
 
             ' Appends one line per error to Error.log in the program folder. Day, month, hour and
@@ -151,6 +152,7 @@ errore:
 errore:
 
         If Err.Number <> 0 Then
+            If objConnection.State <> ConnectionState.Closed Then objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbNewLine & "Contattare il Fornitore del Software per segnalare l'errore.")
 
             File.AppendAllText(Application.StartupPath & "\Error.log", Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbNewLine)
@@ -320,9 +322,7 @@ errore:
 
     End Sub
     ''' <summary>
-    ''' Unlike the text handlers, this bound is TextBox12 alone, not TextBox12 times TextBox10. With
-    ''' price 10, quantity 3 and TextBox14 at 25, the text handlers enable Button5 (25 &lt;= 30),
-    ''' but a selection here disables it (25 &gt; 10).
+    ''' Same bound as the text handlers: TextBox12 times TextBox10.
     ''' </summary>
     Private Sub ComboBox2_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox2.SelectedIndexChanged
         On Error Resume Next
@@ -330,7 +330,7 @@ errore:
         Dim totaleparziale As Double
         Dim totaleparzialebarra As Double
         totaleparziale = TextBox14.Text
-        totaleparzialebarra = TextBox12.Text
+        totaleparzialebarra = TextBox12.Text * 1 * TextBox10.Text
 
         If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And totaleparziale <= totaleparzialebarra Then
             Button5.Enabled = True
@@ -341,7 +341,7 @@ errore:
     End Sub
 
     ''' <summary>
-    ''' Same bound as in ComboBox2_SelectedIndexChanged: TextBox12 alone, without the quantity.
+    ''' Same bound as the text handlers: TextBox12 times TextBox10.
     ''' </summary>
     Private Sub ComboBox3_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox3.SelectedIndexChanged
 
@@ -350,7 +350,7 @@ errore:
         Dim totaleparziale As Double
         Dim totaleparzialebarra As Double
         totaleparziale = TextBox14.Text
-        totaleparzialebarra = TextBox12.Text
+        totaleparzialebarra = TextBox12.Text * 1 * TextBox10.Text
 
         If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And totaleparziale <= totaleparzialebarra Then
             Button5.Enabled = True
