@@ -76,7 +76,8 @@ Partial Public Class zRevOrdinazione
         Dim ComandoID1b As New MySqlCommand(sSelect, objConnection)
         ComandoID1b.Parameters.AddWithValue("@Numero", ComboBox7.Text)
         ComandoID1b.Parameters.AddWithValue("@Anno", ComboBox1.Text)
-        Dim ReaderID1b As MySqlDataReader
+        Dim ReaderID1b As MySqlDataReader = Nothing
+        Try
         ReaderID1b = ComandoID1b.ExecuteReader
         ReaderID1b.Read()
         ' If no order matches Numero and Anno, Read returns False and Item(0) throws. If several
@@ -255,6 +256,8 @@ Partial Public Class zRevOrdinazione
             Dim ReaderUp3 As MySqlDataAdapter = ComandoUp3.ExecuteScalar
         End If
         'Elimina righe fattura
+        Dim TransRighe As MySqlTransaction = objConnection.BeginTransaction()
+        Try
         sSelect = "DELETE FROM ContenutoOrdinazione WHERE Fattura=" & FatturaID & ""
         Dim ComandoDEL As New MySqlCommand(sSelect, objConnection)
         Dim ReaderDEL As MySqlDataAdapter = ComandoDEL.ExecuteScalar
@@ -296,6 +299,11 @@ Partial Public Class zRevOrdinazione
             'CONTROLLA SE LA MERCE è STATA ORDINATA
             If Me.CheckBox4.Checked = True Then controllaMerceOrdinata(FatturaID, lngIndiceRiga)
         Next lngIndiceRiga
+        TransRighe.Commit()
+        Catch
+        TransRighe.Rollback()
+        Throw
+        End Try
 
         'CAMPO RIPORTO
         sSelect = "SELECT count(CampoA4) FROM Table01 WHERE CampoA3='" & FatturaID & "'"
@@ -333,7 +341,10 @@ Partial Public Class zRevOrdinazione
         Dim ReaderIns3b As MySqlDataAdapter
         ReaderIns3b = ComandoIns3b.ExecuteScalar
         If objConnection.State = ConnectionState.Open Then objConnection.Close()
+        Finally
+        If ReaderID1b IsNot Nothing AndAlso Not ReaderID1b.IsClosed Then ReaderID1b.Close()
         If objConnection.State = ConnectionState.Open Then objConnection.Close()
+        End Try
 
         ' One line is appended to Error.log in the program folder for each failure. Err.Erl is 0
         ' unless the failing statement carries a line number.
