@@ -9,8 +9,8 @@ Partial Public Class zRevOrdinazione
     ''' details, lines and payment.
     ''' </summary>
     Private Sub riempifattura()
-        ' Any runtime error jumps to Err_Line, so every step after the failing one is skipped,
-        ' including closing the connection.
+        ' Any runtime error jumps to Err_Line, so every step after the failing one is skipped;
+        ' the handler then closes the connection.
         On Error GoTo Err_Line
         'carica prima il db del cliente ad alto livello,cioè: nome e le altre variabili importanti come pagamento, etc
 
@@ -215,6 +215,8 @@ Partial Public Class zRevOrdinazione
 Err_Line:   ' Error-handling routines.
 
         If Err.Number <> 0 Then
+            If objReaderMaxID IsNot Nothing AndAlso Not objReaderMaxID.IsClosed Then objReaderMaxID.Close()
+            If objConnection IsNot Nothing AndAlso objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString() & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             File.AppendAllText(Application.StartupPath & "\Error.log", DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
         Else
@@ -365,6 +367,7 @@ Err_Line:   ' Error-handling routines.
         If objConnection.State = ConnectionState.Open Then objConnection.Close()
 Err_Line:   ' Error-handling routines.
         If Err.Number <> 0 Then
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString() & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             File.AppendAllText(Application.StartupPath & "\Error.log", DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
         Else
