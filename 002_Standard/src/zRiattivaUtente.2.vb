@@ -12,7 +12,7 @@ Public Class zRiattivaUtente
 
     ''' <summary>
     ''' Holds the ID (column 0) of each listed user at the same position as its ListBox row, so
-    ''' memo(i) belongs to ListBox1.Items(i); indexes 0 to 500 give room for 501 users.
+    ''' memo(i) belongs to ListBox1.Items(i); riempilista resizes it to the counted users.
     ''' </summary>
     Private memo(500) As Integer ' verrà riempita con i codici utente
 
@@ -63,6 +63,7 @@ Public Class zRiattivaUtente
         ' This count sets how many rows the next loop reads, so both queries must use the same
         ' WHERE filter.
         quanti = letturaMySql(0)
+        ReDim memo(quanti)
 
         letturaMySql.Close()
 
@@ -72,7 +73,7 @@ Public Class zRiattivaUtente
         letturaMySql = apriMySql.ExecuteReader
         ' Rows are added in reader order, keeping list positions and memo positions aligned.
         For i = 0 To quanti - 1
-            letturaMySql.Read()
+            If Not letturaMySql.Read() Then Exit For
             ' Column 1 is the same value the log later records as the username.
             ListBox1.Items.Add(letturaMySql(1) & " " & letturaMySql(2) & "    Ruolo : " & letturaMySql(4) & " ")
             memo(i) = letturaMySql(0)
@@ -102,6 +103,8 @@ gestioneerrori:
             Dim filename As String = AppPath + "\Error.log"
             File.AppendAllText(filename, DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
 
+            If letturaMySql IsNot Nothing AndAlso Not letturaMySql.IsClosed Then letturaMySql.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             Exit Sub
         End If
     End Sub
@@ -121,6 +124,7 @@ gestioneerrori:
         Dim inserimentoDT As MySql.Data.MySqlClient.MySqlDataAdapter
         Dim valore As String
         Dim utentestringa, qualeutente As String
+        Dim transazione As MySql.Data.MySqlClient.MySqlTransaction
 
         selezione = New MySqlCommand
         If objConnection.State = ConnectionState.Closed Then
@@ -141,18 +145,21 @@ gestioneerrori:
         ' list is refilled.
         valore = "UPDATE Utente SET Attivo='SI' WHERE ID = " & memo(ListBox1.SelectedIndex) & ""
 
-        apriMySql = New MySql.Data.MySqlClient.MySqlCommand(valore, objConnection)
+        transazione = objConnection.BeginTransaction()
+        apriMySql = New MySql.Data.MySqlClient.MySqlCommand(valore, objConnection, transazione)
         inserisciMySql = apriMySql.ExecuteScalar()
 
         utentestringa = Principale.TextBox6.Text
         valore = "INSERT INTO Operazioni (Data,Ora,Testo,Utente) VALUES (@Data,@Ora,@Testo,@Utente);"
-        inserimento = New MySqlCommand(valore, objConnection)
+        inserimento = New MySqlCommand(valore, objConnection, transazione)
         inserimento.Parameters.AddWithValue("@Data", Principale.DataMySql(Now.Date, "D"))
         ' Hour, minute and second are not zero-padded: at 09:05:03 the time part is "9:5:3".
         inserimento.Parameters.AddWithValue("@Ora", Principale.DataMySql(Now.Date, "D") & " " & Now.Hour & ":" & Now.Minute & ":" & Now.Second)
         inserimento.Parameters.AddWithValue("@Testo", "L'Utente con username: " & qualeutente & " è stato riattivato")
         inserimento.Parameters.AddWithValue("@Utente", utentestringa)
         inserimentoDT = inserimento.ExecuteScalar()
+        transazione.Commit()
+        transazione = Nothing
 
         ' Closed here because riempilista opens the connection itself when it finds it closed.
         If objConnection.State = ConnectionState.Open Then
@@ -171,6 +178,9 @@ gestioneerrori:
             Dim AppPath As String = Application.StartupPath
             Dim filename As String = AppPath + "\Error.log"
             File.AppendAllText(filename, Now.Day.ToString & "/" & Now.Month.ToString & "/" & Now.Year.ToString & " Ora:" & Now.Hour & ":" & Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
+            If letturaMySql IsNot Nothing AndAlso Not letturaMySql.IsClosed Then letturaMySql.Close()
+            If transazione IsNot Nothing Then transazione.Rollback()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             Exit Sub
         End If
     End Sub
