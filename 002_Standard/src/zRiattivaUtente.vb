@@ -6,7 +6,7 @@ Public Class zRiattivaUtente
 
     ''' <summary>
     ''' Holds the Utente ID of each listed row at the same index as its ListBox row, so the list and
-    ''' this array must be filled together; indices run 0 to 500.
+    ''' this array must be filled together; it is resized on each fill to the row count.
     ''' </summary>
     Dim memo(500) As Integer
 
@@ -63,6 +63,7 @@ New MySqlConnection("Data Source=" & Principale.TextBoxiIndirizzo.Text & _
         reader = cmd.ExecuteReader()
         reader.Read()
         nRec = reader.Item(0)
+        ReDim memo(nRec)
         reader.Close()
 
         sql = "SELECT * FROM Utente WHERE Ruolo <> 'Amministratore' AND Attivo='NO'"
@@ -101,6 +102,8 @@ ErrorHandlerEAT:    '*** DBDEF
             MsgBox("Unexpected error" + Err.Number.ToString() & " in Form " & Me.Name.ToString() & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             System.IO.File.AppendAllText(Application.StartupPath + "\Error.log", Date.Now.Day.ToString() & "/" & Date.Now.Month.ToString() & "/" & Date.Now.Year.ToString() & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString() & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
         End If
+        If reader IsNot Nothing AndAlso Not reader.IsClosed Then reader.Close()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
         Exit Sub    '*** /DBDEF
 
     End Sub
@@ -166,6 +169,8 @@ ErrorHandlerEAT: '*** DBDEF
             MsgBox("Unexpected error" + Err.Number.ToString() & " in Form " & Me.Name.ToString() & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             System.IO.File.AppendAllText(Application.StartupPath + "\Error.log", Date.Now.Day.ToString() & "/" & Date.Now.Month.ToString() & "/" & Date.Now.Year.ToString() & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString() & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
         End If
+        If reader1 IsNot Nothing AndAlso Not reader1.IsClosed Then reader1.Close()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
         Exit Sub    '*** /DBDEF
 
     End Sub
