@@ -163,6 +163,7 @@ errorHandler:
         Exit Sub
         'INTERCETTAZIONE DELL'ERRORE
 errorHandler:
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
         MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
         File.AppendAllText(Application.StartupPath & "\Error.log", DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
         Exit Sub
@@ -237,6 +238,7 @@ errorHandler:
         Exit Sub
         'INTERCETTAZIONE DELL'ERRORE
 errorHandler:
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
         MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
         File.AppendAllText(Application.StartupPath & "\Error.log", DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
         Exit Sub
@@ -310,6 +312,7 @@ errorHandler:
         Exit Sub
         'INTERCETTAZIONE DELL'ERRORE
 errorHandler:
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
         MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
         File.AppendAllText(Application.StartupPath & "\Error.log", DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
         Exit Sub
@@ -383,6 +386,7 @@ errorHandler:
         Exit Sub
         'INTERCETTAZIONE DELL'ERRORE
 errorHandler:
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
         MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
         File.AppendAllText(Application.StartupPath & "\Error.log", DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
         Exit Sub
@@ -789,13 +793,28 @@ errorHandler:
             objConnection.Close()
         End If
 
+        LiberaFont(pageFontNor8T, pageFontNor10T, pageFontBoldT, pageFontNor, pageFontBoldG, PiccoloBold, PiccoloNor, PiccoloNorM)
+
         Exit Sub
         'INTERCETTAZIONE DELL'ERRORE
 errorHandler:
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
+        LiberaFont(pageFontNor8T, pageFontNor10T, pageFontBoldT, pageFontNor, pageFontBoldG, PiccoloBold, PiccoloNor, PiccoloNorM)
+        STARTC = 0
+        ENDC = 0
+        NumPagParziale = 1
+        RIGHEfatte = 0
+        RigaI = 0
         MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
         File.AppendAllText(Application.StartupPath & "\Error.log", DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
         Exit Sub
 
+    End Sub
+
+    Private Sub LiberaFont(ByVal ParamArray fonts() As Font)
+        For Each f As Font In fonts
+            If f IsNot Nothing Then f.Dispose()
+        Next
     End Sub
 
 End Class
