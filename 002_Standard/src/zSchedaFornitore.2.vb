@@ -20,7 +20,7 @@ Public Class zSchedaFornitore
     Private Sub SchedaFornitore_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' The supplier ID is read from the current row, column 0, of the list grid. A missing
         ' current row throws here.
-        ID = AnagraficaFornitori.DataGridView1.Item(0, AnagraficaFornitori.DataGridView1.CurrentRow.Index).Value
+        ID = zAnagraficaFornitori.DataGridView1.Item(0, zAnagraficaFornitori.DataGridView1.CurrentRow.Index).Value
         zAnagraficaFornitori.Close()
         ' The hidden TextBox35 carries the ID for riempistorico and for the FornitoreID of new
         ' contacts.
@@ -131,6 +131,9 @@ Public Class zSchedaFornitore
                 My.Computer.FileSystem.WriteAllText(Application.StartupPath & "\Error.log", Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & System.Environment.NewLine, True)
             End If
         Catch
+            If objConnection.State = ConnectionState.Open Then
+                objConnection.Close()
+            End If
             If Err.Number <> 0 Then
                 MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & "" & System.Environment.NewLine & "Contattare il Fornitore del Software per segnalare l'errore.")
                 My.Computer.FileSystem.WriteAllText(Application.StartupPath & "\Error.log", Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & System.Environment.NewLine, True)
@@ -188,6 +191,8 @@ Public Class zSchedaFornitore
         ReaderDB.Close()
         ' The one-row and many-row branches differ only in the singular or plural wording of the
         ' label. With zero rows, nothing is added and the fill loop below does not run.
+        Button1.Enabled = True
+        Button3.Enabled = True
         If coununtaz > 1 Then
             DataGridView1.Rows.Add(coununtaz)
             Label17.Text = coununtaz & " rappresentanti trovati"
@@ -387,11 +392,10 @@ Public Class zSchedaFornitore
             Dim anno As String
             Dim mese As String
             Dim lunghezza As Integer
-            ' Dates the current culture can parse are rebuilt as month/day/year text before
-            ' conversion.
+            ' Dates the current culture can parse are taken directly as their date part.
             If Date.TryParse(DataGridView2.Rows(DataGridView2.CurrentRow.Index).Cells(1).Value, dadata) = True Then
                 datacon = CDate(DataGridView2.Rows(DataGridView2.CurrentRow.Index).Cells(1).Value)
-                dadata = CDate(datacon.Date.Month & "/" & datacon.Date.Day & "/" & datacon.Date.Year)
+                dadata = datacon.Date
             Else
                 ' Otherwise the cell text is cut up by position as day/month/year. The year is the
                 ' last four characters, and one-digit day or month parts lose their trailing "/".
@@ -533,6 +537,8 @@ Public Class zSchedaFornitore
                     End If
                     DataGridView2.Rows.Clear()
                     riempistorico()
+                Case Else
+                    Exit Try
             End Select
 
             If objConnection.State = ConnectionState.Closed Then
@@ -580,15 +586,18 @@ Public Class zSchedaFornitore
     End Sub
 
     Private Sub TextBox1_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox1.TextChanged
-        ' Trailing spaces are removed as the user types, and saving is allowed only while the name
-        ' is not empty.
-        TextBox1.Text = TextBox1.Text.TrimEnd(" ")
-        If TextBox1.Text = "" Then
+        ' Trailing spaces are removed when the box loses focus, and saving is allowed only while
+        ' the name is not empty.
+        If TextBox1.Text.TrimEnd(" ") = "" Then
             Button2.Enabled = False
         Else
             Button2.Enabled = True
         End If
 
+    End Sub
+
+    Private Sub TextBox1_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox1.Leave
+        TextBox1.Text = TextBox1.Text.TrimEnd(" ")
     End Sub
 
     Private Sub TextBox4_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox4.KeyPress
