@@ -12,6 +12,7 @@ Public Class zSchedaFornitore
     ''' </summary>
     Dim objConnection As New MySqlConnection("Data Source=" & Principale.TextBoxiIndirizzo.Text & ";Database=" & Principale.TextBoxiDatabase.Text & ";User=" & Principale.TextBoxiUser.Text & ";Password=" & Principale.TextBoxiPassword.Text & ";Connect Timeout=30;")
     Dim ID As Integer
+    Dim contattoEliminato As Boolean
 
     ''' <summary>
     ''' Closing this form shows the supplier list again inside the main MDI window.
@@ -132,6 +133,8 @@ L0:
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
 
             IO.File.AppendAllText(Application.StartupPath & "\Error.log", Now.Day.ToString & "/" & Now.Month.ToString & "/" & Now.Year.ToString & " Ora:" & Now.Hour & ":" & Now.Minute & " - " & " Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
+            If rdr IsNot Nothing AndAlso Not rdr.IsClosed Then rdr.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
         Else
 
         End If
@@ -401,7 +404,7 @@ L0:
         Dim it As DateTime
         If DateTime.TryParse(DataGridView2.Rows(DataGridView2.CurrentRow.Index).Cells(1).Value, it) Then
             it = DataGridView2.Rows(DataGridView2.CurrentRow.Index).Cells(1).Value
-            it = it.Date.Month.ToString & "/" & it.Date.Day.ToString & "/" & it.Date.Year.ToString
+            it = it.Date
         Else
             ' Fallback for text that does not parse as a date in the current culture. It is read
             ' as day/month/year and rebuilt as month/day/year. For example, "5/3/2020" gives dd
@@ -523,6 +526,7 @@ L0:
     ''' </summary>
     Private Sub Button6_Click(sender As System.Object, e As System.EventArgs) Handles Button6.Click
         delete()
+        If Not contattoEliminato Then Exit Sub
         Button7.Enabled = False
         cancellacontatto()
     End Sub
@@ -531,6 +535,7 @@ L0:
 
         ' Errors jump to L0, which shows a message and appends to Error.log.
         On Error GoTo L0
+        contattoEliminato = False
 
 
         ' The confirmation shows the date and type (cells 1 and 2). The deletion uses the hidden
@@ -548,10 +553,13 @@ L0:
             cmd.Parameters.AddWithValue("@ID", DataGridView2.Item(0, DataGridView2.CurrentRow.Index).Value)
 
             rdr = cmd.ExecuteScalar()
+            contattoEliminato = True
 
             If objConnection.State = ConnectionState.Open Then objConnection.Close()
             DataGridView2.Rows.Clear()
             riempistorico()
+        Else
+            Exit Sub
         End If
 
         If objConnection.State = ConnectionState.Closed Then objConnection.Open()
@@ -594,9 +602,7 @@ L0:
     End Sub
 
     Private Sub TextBox1_TextChanged(sender As System.Object, e As System.EventArgs) Handles TextBox1.TextChanged
-        ' Setting Text here raises TextChanged again. The second pass finds nothing left to trim,
-        ' so the recursion stops.
-        TextBox1.Text = TextBox1.Text.TrimEnd(" ")
+        ' Trailing spaces are removed when the field is left, in TextBox1_Leave.
 
         ' The company name (Rag. Sociale) is required, and Save stays disabled while it is empty.
         If TextBox1.Text = "" Then
@@ -605,6 +611,10 @@ L0:
             Button2.Enabled = True
         End If
 
+    End Sub
+
+    Private Sub TextBox1_Leave(sender As System.Object, e As System.EventArgs) Handles TextBox1.Leave
+        TextBox1.Text = TextBox1.Text.TrimEnd(" ")
     End Sub
 
     Private Sub TextBox4_KeyPress(sender As System.Object, e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox4.KeyPress
