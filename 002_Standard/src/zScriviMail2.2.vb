@@ -13,6 +13,9 @@ Public Class zScriviMail2
     Dim SMTP As String
     Dim StatoInternet As Integer
     Dim Connessione As Boolean
+    Dim Utente As String
+    Private Delegate Function LeggiDelegate(ByVal c As Control) As String
+    Private Delegate Sub ScriviDelegate(ByVal c As Control, ByVal t As String)
     ''' <summary>
     ''' Both connection strings are built once, from the main form's fields, when this form is
     ''' created. Later edits there are not seen by this instance.
@@ -116,7 +119,7 @@ Public Class zScriviMail2
         End If
         TextBox5.Text = (RECORD.Item(1)).ToString
         RECORD.Close()
-        If VisualOrdinazione.DataGridView1.RowCount > 0 Then
+        If zVisualOrdinazione.DataGridView1.RowCount > 0 Then
             Dim Sql1 As String = "SELECT Giorno FROM Ordinazioni WHERE (Numero=@Numero AND Anno=@Anno)"
             Dim Comando1 As New MySqlCommand(Sql1, objConnection)
             Comando1.Parameters.AddWithValue("@Numero", zVisualOrdinazione.ComboBox7.Text)
@@ -145,13 +148,13 @@ Public Class zScriviMail2
             TextBox3.Text = TextBox3.Text & "            ORDINAZIONE DEL " & giorno & "/" & zVisualOrdinazione.ComboBox9.Text & "/" & zVisualOrdinazione.ComboBox1.Text & vbCrLf & vbCrLf
             RECORD2.Close()
 
-            For i = 0 To VisualOrdinazione.DataGridView1.RowCount - 1 Step 1
+            For i = 0 To zVisualOrdinazione.DataGridView1.RowCount - 1 Step 1
                 TextBox3.Text = TextBox3.Text & zVisualOrdinazione.DataGridView1.Item(0, i).Value
                 TextBox3.Text = TextBox3.Text & zVisualOrdinazione.DataGridView1.Item(1, i).Value & " "
                 If zVisualOrdinazione.DataGridView1.Item(2, i).Value <> "" Then
                     TextBox3.Text = TextBox3.Text & "COD:" & zVisualOrdinazione.DataGridView1.Item(2, i).Value & " - "
                 End If
-                TextBox3.Text = TextBox3.Text & VisualOrdinazione.DataGridView1.Item(3, i).Value & " - "
+                TextBox3.Text = TextBox3.Text & zVisualOrdinazione.DataGridView1.Item(3, i).Value & " - "
 
                 TextBox3.Text = TextBox3.Text & "Prezzo Un. €" & zVisualOrdinazione.DataGridView1.Item(4, i).Value & " "
                 TextBox3.Text = TextBox3.Text & "Imponibile €" & zVisualOrdinazione.DataGridView1.Item(5, i).Value & " "
@@ -194,16 +197,17 @@ Public Class zScriviMail2
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         If BackgroundWorker1.IsBusy <> True Then
+            Utente = Principale.TextBox6.Text
+            Me.Hide()
             BackgroundWorker1.RunWorkerAsync()
             MsgBox("Inoltro mail..." + Chr(13) + "Attendere il messaggio di completamento.", MsgBoxStyle.Information)
-            Me.Close()
         Else
             MsgBox("Invio mail già in esecuzione...", MsgBoxStyle.Information)
         End If
     End Sub
 
     Private Sub InvioAsync()
-        If TextBox2.Text.ToString().IndexOf("@") = -1 Then
+        If Leggi(TextBox2).IndexOf("@") = -1 Then
             MsgBox("La mail specificata per il mittente" + Chr(13) + "non è conforme al formato degli indirizzi di posta elettronica." + Chr(13) + "Impossibile procedere!", MsgBoxStyle.Exclamation)
         Else
             ConnessioneInternet()
@@ -215,24 +219,24 @@ Public Class zScriviMail2
                 If objConnection.State = ConnectionState.Closed Then
                     objConnection.Open()
                 End If
-                Dim Mess As String = Principale.TextBox6.Text
-                TextBox1.Text = TextBox1.Text.Replace("'", "''")
-                TextBox2.Text = TextBox2.Text.Replace("'", "''")
+                Dim Mess As String = Utente
+                Scrivi(TextBox1, Leggi(TextBox1).Replace("'", "''"))
+                Scrivi(TextBox2, Leggi(TextBox2).Replace("'", "''"))
 
                 ' Ora is the date plus unpadded hour, minute and second, so 9:05:07 is stored as
                 ' "9:5:7".
                 Dim sql As String = "INSERT INTO Operazioni (Data,Ora,Testo,Utente) VALUES ('" & Principale.DataMySql(Now.Date, "D") & "','" & Principale.DataMySql(Now.Date, "D") & " " & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "',@Testo,@Utente);"
                 Dim COMANDOCLIENTI As New MySqlCommand(sql, objConnection)
-                COMANDOCLIENTI.Parameters.AddWithValue("@Testo", "Inviata Mail a " & TextBox4.Text)
+                COMANDOCLIENTI.Parameters.AddWithValue("@Testo", "Inviata Mail a " & Leggi(TextBox4))
                 COMANDOCLIENTI.Parameters.AddWithValue("@Utente", Mess)
                 Dim RECORD As MySqlDataAdapter = COMANDOCLIENTI.ExecuteScalar
 
-                TextBox1.Text = TextBox1.Text.Replace("''", "'")
-                TextBox2.Text = TextBox2.Text.Replace("''", "'")
+                Scrivi(TextBox1, Leggi(TextBox1).Replace("''", "'"))
+                Scrivi(TextBox2, Leggi(TextBox2).Replace("''", "'"))
                 If objConnection.State = ConnectionState.Open Then
                     objConnection.Close()
                 End If
-                Me.Close()
+                Me.Invoke(New MethodInvoker(AddressOf Me.Close))
             ElseIf Connessione = True And StatoInternet <> 81 And StatoInternet <> 18 Then
                 MsgBox("Impossibile inoltrare l'e-mail al server." + Chr(13) + "Il computer è collegato ad una rete locale" + Chr(13) + "ma non ha acesso ad Internet." + Chr(13) + Chr(13) + "Stato Rete: " & StatoInternet, MsgBoxStyle.Critical)
             Else
@@ -272,9 +276,9 @@ Public Class zScriviMail2
         Dim Email As New MailMessage()
         ' Throws if TextBox2 is not a valid address. The "@" test in InvioAsync only catches a
         ' missing "@".
-        Email.From = New MailAddress(TextBox2.Text)
-        Email.To.Add(TextBox4.Text)
-        Select Case ComboBox1.Text
+        Email.From = New MailAddress(Leggi(TextBox2))
+        Email.To.Add(Leggi(TextBox4))
+        Select Case Leggi(ComboBox1)
             Case "Alta"
                 Email.Priority = MailPriority.High
             Case "Normale"
@@ -282,18 +286,23 @@ Public Class zScriviMail2
             Case "Bassa"
                 Email.Priority = MailPriority.Low
         End Select
-        Email.Subject = TextBox6.Text
-        Email.Body = TextBox3.Text
-        If TextBox7.Text <> "" Then
-            Dim Allegato1 As New Attachment(TextBox7.Text)
+        Email.Subject = Leggi(TextBox6)
+        Email.Body = Leggi(TextBox3)
+        If Leggi(TextBox7) <> "" Then
             ' The attachment is added only when the path still exists at send time.
-            If System.IO.File.Exists(TextBox7.Text) Then
+            If System.IO.File.Exists(Leggi(TextBox7)) Then
+                Dim Allegato1 As New Attachment(Leggi(TextBox7))
                 Email.Attachments.Add(Allegato1)
             End If
         End If
         ' Only the host is set, so the client uses its default port and no credentials.
         Dim ClientSmtp As New SmtpClient(SMTP)
-        ClientSmtp.Send(Email)
+        Try
+            ClientSmtp.Send(Email)
+        Finally
+            ClientSmtp.Dispose()
+            Email.Dispose()
+        End Try
     End Sub
 
     Private Sub Button6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button6.Click
@@ -354,5 +363,30 @@ Public Class zScriviMail2
         ' Runs the checks, the send and the log insert off the UI thread, so a slow SMTP server
         ' does not freeze the form.
         InvioAsync()
+    End Sub
+
+    Private Sub BackgroundWorker1_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
+        If e.Error IsNot Nothing Then
+            MsgBox("Errore durante l'invio della mail:" + Chr(13) + e.Error.Message, MsgBoxStyle.Critical)
+        End If
+        ' Shows the form again when the send did not close it.
+        If Not Me.IsDisposed Then
+            Me.Show()
+        End If
+    End Sub
+
+    Private Function Leggi(ByVal c As Control) As String
+        If c.InvokeRequired Then
+            Return CStr(c.Invoke(New LeggiDelegate(AddressOf Leggi), c))
+        End If
+        Return c.Text
+    End Function
+
+    Private Sub Scrivi(ByVal c As Control, ByVal t As String)
+        If c.InvokeRequired Then
+            c.Invoke(New ScriviDelegate(AddressOf Scrivi), c, t)
+        Else
+            c.Text = t
+        End If
     End Sub
 End Class
