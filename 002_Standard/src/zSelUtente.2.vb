@@ -65,7 +65,7 @@ Public Class zSelUtente
 
         If cont = 0 Then
             Dim Orario As Date = Date.Now
-            If Not File.Exists("Ottica.log") Then
+            If Not File.Exists(Application.StartupPath + "\" + "Ottica.log") Then
                 Dim fsException As StreamWriter = File.CreateText(Application.StartupPath + "\" + "Ottica.log")
                 File.SetAttributes(Application.StartupPath + "\" + "Ottica.log", FileAttributes.Hidden)
                 fsException.WriteLine(Orario & " Utente inserito : " + UsernameTextBox.Text)
@@ -207,6 +207,7 @@ Public Class zSelUtente
 
 Errore:
 
+        If objConnection.State <> ConnectionState.Closed Then objConnection.Close()
         If Not Err.Number = 0 Then
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim FILE_NAME As String = Application.StartupPath + "\" + "Error.log"
@@ -291,6 +292,7 @@ Errore:
         Dim Mese As Integer
 
         Dim avviso As String = "Compleanni di oggi " + Date.Now.ToString().Substring(0, 10) + " :" + Chr(13) + Chr(13)
+        Dim intestazione As Integer = avviso.Length
 
         If objConnection.State = ConnectionState.Closed Then
             objConnection.Open()
@@ -314,12 +316,13 @@ Errore:
             Dim reader2 As MySqlDataReader = cmd2.ExecuteReader
 
             For x As Integer = 0 To totale - 1
-                reader2.Read()
+                If Not reader2.Read() Then Exit For
+                If IsDBNull(reader2(5)) Then Continue For
 
                 data = reader2(5)
                 If System.DateTime.TryParse(data.Month.ToString & "/" & data.Day.ToString & "/" & data.Year.ToString, data2) Then
-                    Giorno = data.Month
-                    Mese = data.Day
+                    Mese = data.Month
+                    Giorno = data.Day
                 Else
                     Mese = data.Month
                     Giorno = data.Day
@@ -332,8 +335,9 @@ Errore:
                     End If
                 End If
             Next
+            Dim trovati As Boolean = avviso.Length > intestazione
             avviso += Chr(13) + "Tanti Auguri anche da TORVALIO!"
-            If avviso.Length > 62 Then
+            If trovati Then
                 MsgBox(avviso, MsgBoxStyle.Information, "Avviso Compleanni")
             End If
 
