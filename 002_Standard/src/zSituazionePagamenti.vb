@@ -53,6 +53,7 @@ Public Class zSituazionePagamenti
             mySqlCommand = New MySqlCommand(sqlQuery, objConnection)
             mySqlDataReader = mySqlCommand.ExecuteReader
 
+            Try
             For i = 0 To righe - 1
                 mySqlDataReader.Read()
                 DataGridView4.Rows(i).Cells(0).Value = mySqlDataReader.Item(0)
@@ -80,7 +81,10 @@ Public Class zSituazionePagamenti
                     Next
                 End If
             Next
-            mySqlDataReader.Close()
+            Finally
+                mySqlDataReader.Close()
+                objConnection.Close()
+            End Try
         Else
             Label5.Text = "Nessun elemento trovato"
         End If
