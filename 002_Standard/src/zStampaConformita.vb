@@ -33,6 +33,7 @@ Public Class zStampaConformita
             PrintPreviewDialog1.Document.PrinterSettings.PrinterName = Principale.TextBox8.Text
         End If
         PrintPreviewDialog1.ShowDialog()
+        PrintPreviewDialog1.Dispose()
 
     End Sub
 
@@ -50,6 +51,7 @@ Public Class zStampaConformita
             PrintPreviewDialog1.Document.PrinterSettings.PrinterName = Principale.TextBox8.Text
         End If
         PrintPreviewDialog1.ShowDialog()
+        PrintPreviewDialog1.Dispose()
     End Sub
 
     Private Sub PrintDocument2_PrintPage(sender As Object, e As PrintPageEventArgs) Handles PrintDocument2.PrintPage
@@ -103,7 +105,9 @@ Public Class zStampaConformita
             ' The logo is drawn only when the stored file exists. The text fields are the same in
             ' both branches.
             If IO.File.Exists(percorso) = True Then
-                e.Graphics.DrawImage(Drawing.Image.FromFile(percorso), 20, 20, 150, 75)
+                Dim logo As Drawing.Image = Drawing.Image.FromFile(percorso)
+                e.Graphics.DrawImage(logo, 20, 20, 150, 75)
+                logo.Dispose()
 
                 alt = d1.Item(1).ToString()
                 e.Graphics.DrawString(alt, myfont1, Brushes.Black, 270, 35)
@@ -137,10 +141,9 @@ Public Class zStampaConformita
         e.Graphics.DrawString(zSchedaCliente.TextBox13.Text, myFont2, Brushes.Black, 390, 215)
         e.Graphics.DrawString(zSchedaCliente.TextBox14.Text, myFont2, Brushes.Black, 530, 215)
         e.Graphics.DrawString(zSchedaCliente.TextBox15.Text, myFont2, Brushes.Black, 570, 215)
-        ' Keeps the first Length minus (position of "(" plus one) characters. For a 10-character
-        ' text with "(" at index 6, the first 3 characters are kept. With no "(", IndexOf gives -1
-        ' and the whole text is printed.
-        e.Graphics.DrawString(zSchedaCliente.TextBox16.Text.Substring(0, zSchedaCliente.TextBox16.Text.Length - (zSchedaCliente.TextBox16.Text.IndexOf("(") + 1)), myFont2, Brushes.Black, 610, 215)
+        ' Keeps the text before the first "(". For a 10-character text with "(" at index 6, the
+        ' first 6 characters are kept. With no "(", the whole text is printed.
+        e.Graphics.DrawString(zSchedaCliente.TextBox16.Text.Split("("c)(0), myFont2, Brushes.Black, 610, 215)
         e.Graphics.DrawString(zSchedaCliente.TextBox18.Text, myFont2, Brushes.Black, 680, 215)
 
         'dettagliolente
@@ -174,12 +177,12 @@ Public Class zStampaConformita
 
             ' Marks that the right lens row was read, so the left lens block skips the shared
             ' fields 2-6 and 15 already drawn at the same positions.
-            Dentro = "D"
+            Dentro = If(dw.HasRows, "D", "S")
             dw.Close()
         End If
 
         sx = ""
-        If Not zSchedaCliente.TextBox48.Text = "" Then
+        If Not zSchedaCliente.TextBox48.Text = "" AndAlso IsNumeric(zSchedaCliente.TextBox48.Text) Then
             occhiale = CInt(Int((zSchedaCliente.TextBox48.Text)))
 
             q1 = "SELECT * FROM DettaglioLenteSX WHERE Lente=" & occhiale & ""
@@ -250,12 +253,11 @@ Public Class zStampaConformita
             If rdr2.Item(5).ToString = "S" Then
                 e.Graphics.DrawString("X", myfont1, Brushes.Black, 424, 500)
                 lt = 50
-                ' Texts over 50 characters print on two lines: indexes 0-49 on the first, 51 to
-                ' the end on the second. For 60 characters the second line holds 9 characters, and
-                ' the character at index 50 is not printed.
+                ' Texts over 50 characters print on two lines: indexes 0-49 on the first, 50 to
+                ' the end on the second. For 60 characters the second line holds 10 characters.
                 If rdr2.Item(6).ToString.Length > 50 Then
                     e.Graphics.DrawString(rdr2.Item(6).ToString.Substring(0, lt), myFont2, Brushes.Black, 420, 514)
-                    e.Graphics.DrawString(rdr2.Item(6).ToString.Substring(lt + 1, (rdr2.Item(6).ToString.Length - (lt + 1))), myFont2, Brushes.Black, 420, 528)
+                    e.Graphics.DrawString(rdr2.Item(6).ToString.Substring(lt), myFont2, Brushes.Black, 420, 528)
                 Else
                     e.Graphics.DrawString(rdr2.Item(6).ToString, myFont2, Brushes.Black, 420, 514)
                 End If
@@ -266,7 +268,7 @@ Public Class zStampaConformita
                 lt = 50
                 If rdr2.Item(8).ToString.Length > 50 Then
                     e.Graphics.DrawString(rdr2.Item(8).ToString.Substring(0, lt), myFont2, Brushes.Black, 420, 559)
-                    e.Graphics.DrawString(rdr2.Item(8).ToString.Substring(lt + 1, (rdr2.Item(8).ToString.Length - (lt + 1))), myFont2, Brushes.Black, 420, 573)
+                    e.Graphics.DrawString(rdr2.Item(8).ToString.Substring(lt), myFont2, Brushes.Black, 420, 573)
                 Else
                     e.Graphics.DrawString(rdr2.Item(8).ToString, myFont2, Brushes.Black, 420, 559)
                 End If
@@ -281,7 +283,7 @@ Public Class zStampaConformita
                     lt = 50
                     If rdr2.Item(11).ToString.Length > 50 Then
                         e.Graphics.DrawString(rdr2.Item(11).ToString.Substring(0, lt), myFont2, Brushes.Black, 420, 675)
-                        e.Graphics.DrawString(rdr2.Item(11).ToString.Substring(lt + 1, (rdr2.Item(11).ToString.Length - (lt + 1))), myFont2, Brushes.Black, 420, 689)
+                        e.Graphics.DrawString(rdr2.Item(11).ToString.Substring(lt), myFont2, Brushes.Black, 420, 689)
                     Else
                         e.Graphics.DrawString(rdr2.Item(11).ToString, myFont2, Brushes.Black, 420, 675)
                     End If
@@ -291,7 +293,7 @@ Public Class zStampaConformita
                     lt = 50
                     If rdr2.Item(13).ToString.Length > 50 Then
                         e.Graphics.DrawString(rdr2.Item(13).ToString.Substring(0, lt), myFont2, Brushes.Black, 420, 723)
-                        e.Graphics.DrawString(rdr2.Item(13).ToString.Substring(lt + 1, (rdr2.Item(13).ToString.Length - (lt + 1))), myFont2, Brushes.Black, 420, 737)
+                        e.Graphics.DrawString(rdr2.Item(13).ToString.Substring(lt), myFont2, Brushes.Black, 420, 737)
                     Else
                         e.Graphics.DrawString(rdr2.Item(13).ToString, myFont2, Brushes.Black, 420, 723)
                     End If
@@ -365,6 +367,12 @@ Public Class zStampaConformita
         If objConnection.State = ConnectionState.Open Then
             objConnection.Close()
         End If
+
+        myFont.Dispose()
+        myfont1.Dispose()
+        myfont2.Dispose()
+        myfont3.Dispose()
+        myfont4.Dispose()
 
     End Sub
 
