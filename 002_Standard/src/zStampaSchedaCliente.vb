@@ -25,6 +25,7 @@ Public Class zStampaSchedaCliente
 
     Private Sub stampavisitabianca()
 
+        If PrintPreviewDialog1 IsNot Nothing Then PrintPreviewDialog1.Dispose()
         PrintPreviewDialog1 = New PrintPreviewDialog
         PrintPreviewDialog1.Document = PrintDocument1
 
@@ -63,6 +64,7 @@ Public Class zStampaSchedaCliente
 
     Private Sub stampavisita()
 
+        If PrintPreviewDialog1 IsNot Nothing Then PrintPreviewDialog1.Dispose()
         PrintPreviewDialog1 = New PrintPreviewDialog
         PrintPreviewDialog1.Document = PrintDocument2
 
@@ -130,7 +132,9 @@ Public Class zStampaSchedaCliente
             ' Name and address print in both branches. Only the logo at 50,20 (200 by 100) depends
             ' on the file existing.
             If System.IO.File.Exists(utentis) Then
-                e.Graphics.DrawImage(Image.FromFile(utentis), 50, 20, 200, 100)
+                Dim logo As Image = Image.FromFile(utentis)
+                e.Graphics.DrawImage(logo, 50, 20, 200, 100)
+                logo.Dispose()
                 Dim ragsoc As String = DRgiacenz(1).ToString
                 e.Graphics.DrawString(ragsoc, FontCorriereGrassetto, Brushes.Black, 300, 35)
                 ragsoc = DRgiacenz(2).ToString + " N° " + DRgiacenz(3).ToString + " " + DRgiacenz(5).ToString
@@ -235,16 +239,19 @@ Public Class zStampaSchedaCliente
             DAliOcchiali2.Parameters.AddWithValue("@cliente", Int(zSchedaCliente.TextBox35.Text))
             Dim DRliOcchiali2 As MySqlClient.MySqlDataReader
             DRliOcchiali2 = DAliOcchiali2.ExecuteReader
+            Dim tabOcc As New DataTable
+            tabOcc.Load(DRliOcchiali2)
+            DRliOcchiali2.Close()
             Dim servo2 As Integer = lunghezzaOcc - 30
             If servo2 < 0 Then servo2 = 0
             ' The same 30-row cap and y layout as the visits list, in the right-hand column.
             For i As Integer = servo2 To lunghezzaOcc - 1
-                DRliOcchiali2.Read()
+                Dim rigaOcc As DataRow = tabOcc.Rows(i - servo2)
                 ' The frame's line and model are looked up for each sold pair by the Montatura ID
                 ' of that row.
                 stringa = "SELECT Linea,Modello FROM Montature WHERE ID=@id"
                 Dim dagetOcc As New MySqlClient.MySqlCommand(stringa, objConnection)
-                dagetOcc.Parameters.AddWithValue("@id", DRliOcchiali2(0))
+                dagetOcc.Parameters.AddWithValue("@id", rigaOcc(0))
                 Dim DRGETOcc As MySqlClient.MySqlDataReader
                 DRGETOcc = dagetOcc.ExecuteReader
                 DRGETOcc.Read()
@@ -252,7 +259,7 @@ Public Class zStampaSchedaCliente
                 Dim data As Date
                 ' The value goes through its text form into a Date, so only the date part is
                 ' printed.
-                data = DRliOcchiali2(1).ToString
+                data = rigaOcc(1).ToString
 
                 e.Graphics.DrawString(data.Date & " LINEA: " & DRGETOcc(0).ToString & " MOD: " & DRGETOcc(1).ToString, FontCorriere, Brushes.Black, 410, (360) + ((i + 1) * 20) - (servo2 * 20))
 
@@ -285,6 +292,13 @@ Public Class zStampaSchedaCliente
 
 
         If objConnection.State = ConnectionState.Open Then objConnection.Close()
+
+        FontCorriere.Dispose()
+        FontCorriereGrassetto.Dispose()
+        FontCorriereTesta.Dispose()
+        FontTitolo.Dispose()
+        FontCorriere7Grassetto.Dispose()
+        FontCorriere8.Dispose()
 
     End Sub
 
