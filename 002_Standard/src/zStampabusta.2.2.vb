@@ -25,6 +25,7 @@ Partial Public Class zStampabusta
             DataGridView1.Item(5, ii).Value = DataReader(0) & " " & DataReader(1)
             DataReader.Close()
         Catch ex As Exception
+            If DataReader IsNot Nothing AndAlso Not DataReader.IsClosed Then DataReader.Close()
             DataGridView1.Item(5, ii).Value = "Sconosciuto"
         End Try
         'Montatura
@@ -37,6 +38,7 @@ Partial Public Class zStampabusta
             DataGridView1.Item(8, ii).Value = DataReader(0)
             DataReader.Close()
         Catch ex As Exception
+            If DataReader IsNot Nothing AndAlso Not DataReader.IsClosed Then DataReader.Close()
             DataGridView1.Item(8, ii).Value = "Sconosciuta"
         End Try
         'Lente DX
@@ -49,6 +51,7 @@ Partial Public Class zStampabusta
             DataGridView1.Item(10, ii).Value = DataReader(0)
             DataReader.Close()
         Catch ex As Exception
+            If DataReader IsNot Nothing AndAlso Not DataReader.IsClosed Then DataReader.Close()
             DataGridView1.Item(10, ii).Value = "Sconosciuta"
         End Try
         'Lente SX
@@ -61,6 +64,7 @@ Partial Public Class zStampabusta
             DataGridView1.Item(12, ii).Value = DataReader(0)
             DataReader.Close()
         Catch ex As Exception
+            If DataReader IsNot Nothing AndAlso Not DataReader.IsClosed Then DataReader.Close()
             DataGridView1.Item(12, ii).Value = "Sconosciuta"
         End Try
 
@@ -200,6 +204,7 @@ Partial Public Class zStampabusta
     ''' </summary>
     Private Sub Stampa()
         If RadioButton4.Checked = True Then
+            If PrintPreviewDialog1 IsNot Nothing Then PrintPreviewDialog1.Dispose()
             PrintPreviewDialog1 = New PrintPreviewDialog()
             PrintPreviewDialog1.Document = Me.PrintDocument1
             If Principale.TextBox8.Text <> "" Then
@@ -207,6 +212,7 @@ Partial Public Class zStampabusta
             End If
             PrintPreviewDialog1.ShowDialog()
         Else
+            If PrintPreviewDialog1 IsNot Nothing Then PrintPreviewDialog1.Dispose()
             PrintPreviewDialog1 = New PrintPreviewDialog()
             PrintDocument2.DefaultPageSettings.Landscape = True
             PrintPreviewDialog1.Document = Me.PrintDocument2
