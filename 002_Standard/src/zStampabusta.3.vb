@@ -86,7 +86,9 @@ Partial Public Class zStampabusta
             ' lines start at x 50 in bold.
             Dim LogoRagSoc As String = CStr(myReader(10))
             If File.Exists(LogoRagSoc) Then
-                e.Graphics.DrawImage(Image.FromFile(LogoRagSoc), 50, 35, 100, 50)
+                Dim Logo As Image = Image.FromFile(LogoRagSoc)
+                e.Graphics.DrawImage(Logo, 50, 35, 100, 50)
+                Logo.Dispose()
                 app = myReader(1).ToString()
                 e.Graphics.DrawString(app, Font, Brushes.Black, 155, 35)
                 app = myReader(2).ToString() & " N° " & myReader(3).ToString() & " " & myReader(5).ToString()
@@ -407,7 +409,7 @@ Partial Public Class zStampabusta
             If DsomDx <> "" And Dsomsx = "" Then
                 e.Graphics.DrawString("DI (V) DX:" & DsomDx & " ; SX:" & "____", FontStampaCliente, Brushes.Black, 260, 280)
             End If
-            If DsomDx = "" And SchedaCliente.TextBox26.Text = "" Then
+            If DsomDx = "" And Dsomsx = "" Then
                 e.Graphics.DrawString("DI (V) DX:" & "____ ; SX:" & "____", FontStampaCliente, Brushes.Black, 260, 280)
             End If
 
@@ -633,11 +635,11 @@ Partial Public Class zStampabusta
             ' Each box is converted with the current culture, so the comma decimals need a culture
             ' that uses a comma separator. If any conversion fails, the statement is skipped and
             ' totaleLab stays 0.
-            totaleLab = (TextBox6.Text * 1) + (TextBox7.Text * 1) + (TextBox8.Text * 1) + (TextBox9.Text * 1) + (TextBox10.Text * 1)
+            totaleLab = If(TextBox6.Text = "", 0, TextBox6.Text * 1) + If(TextBox7.Text = "", 0, TextBox7.Text * 1) + If(TextBox8.Text = "", 0, TextBox8.Text * 1) + If(TextBox9.Text = "", 0, TextBox9.Text * 1) + If(TextBox10.Text = "", 0, TextBox10.Text * 1)
             ' The total is formatted through its culture string with the same padding. A total of
             ' 30 prints "30,00" and 12,5 prints "12,50".
             If (UBound(Split((totaleLab * 1), ","))) = 1 Then
-                If (totaleLab * 1).ToString.Substring(0, (totaleLab * 1).ToString.IndexOf(",") + 2).LastIndexOf(",") = ((totaleLab * 1).ToString.Substring(0, (totaleLab * 1).ToString.IndexOf(",") + 2).Length - 2) Then
+                If (totaleLab * 1).ToString.LastIndexOf(",") = ((totaleLab * 1).ToString.Length - 2) Then
                     app1 = "0"
                 Else
                     If ((totaleLab * 1).ToString.Substring(0, (totaleLab * 1).ToString.IndexOf(",") + 2).LastIndexOf(",")) = ((totaleLab * 1).ToString.Substring(0, (totaleLab * 1).ToString.IndexOf(",") + 2).Length - 1) Then
@@ -666,7 +668,7 @@ Partial Public Class zStampabusta
             app1 = ""
 
             If (UBound(Split((totaleLab - (TextBox11.Text * 1)), ","))) = 1 Then
-                If (totaleLab - (TextBox11.Text * 1)).ToString.Substring(0, (totaleLab - (TextBox11.Text * 1)).ToString.IndexOf(",") + 2).LastIndexOf(",") = ((totaleLab - (TextBox11.Text * 1)).ToString.Substring(0, (totaleLab - (TextBox11.Text * 1)).ToString.IndexOf(",") + 2).Length - 2) Then
+                If (totaleLab - (TextBox11.Text * 1)).ToString.LastIndexOf(",") = ((totaleLab - (TextBox11.Text * 1)).ToString.Length - 2) Then
                     app1 = "0"
                 Else
                     If ((totaleLab - (TextBox11.Text * 1)).ToString.Substring(0, (totaleLab - (TextBox11.Text * 1)).ToString.IndexOf(",") + 2).LastIndexOf(",")) = ((totaleLab - (TextBox11.Text * 1)).ToString.Substring(0, (totaleLab - (TextBox11.Text * 1)).ToString.IndexOf(",") + 2).Length - 1) Then
@@ -713,5 +715,10 @@ Partial Public Class zStampabusta
                 e.Graphics.DrawString("Data : " & giorni(Date.Today.DayOfWeek) & ", " & Date.Now.Date.ToString.Substring(0, 10) & " - Busta N° " & TextBox13.Text, FontStampaCliente, Brushes.Black, 50, 770)
             End If
         End If
+        Font.Dispose()
+        FontStampaCliente.Dispose()
+        Font2.Dispose()
+        FontImporto.Dispose()
+        FontTitolo.Dispose()
     End Sub
 End Class
