@@ -316,6 +316,11 @@ Partial Public Class zStampabusta
 
         End Try
     End Sub
+    Private Function Importo(ByVal Testo As String) As Double
+        Dim Valore As Double
+        If Double.TryParse(Testo, Valore) Then Return Valore
+        Return 0
+    End Function
     Private Sub salva()
         Dim MiaStringa As String = ""
         Dim VettS(5) As String
@@ -415,16 +420,15 @@ Partial Public Class zStampabusta
         ComArticolo.Parameters.AddWithValue("@CampoV1", TextBox11.Text)
         rdr = ComArticolo.ExecuteScalar
 
-        ' If any of the five amounts fails to parse, the whole sum becomes 0. No reminder is then
-        ' created. Example: 120+80+0+0+0 = 200 against a deposit of 50 schedules one.
+        ' An amount that is blank or fails to parse counts as 0 in the sum.
+        ' Example: 120+80+0+0+0 = 200 against a deposit of 50 schedules one.
         Try
-            Ris = CDbl(TextBox6.Text) * 1 + CDbl(TextBox7.Text) * 1 + CDbl(TextBox8.Text) * 1 + CDbl(TextBox9.Text) * 1 + CDbl(TextBox10.Text) * 1
+            Ris = Importo(TextBox6.Text) + Importo(TextBox7.Text) + Importo(TextBox8.Text) + Importo(TextBox9.Text) + Importo(TextBox10.Text)
         Catch ex As Exception
             Ris = 0
         End Try
-        ' The deposit is parsed outside the Try, so TextBox11 must hold a number whenever this
-        ' line runs.
-        If Ris > CDbl(TextBox11.Text) * 1 Then
+        ' A deposit that is blank or fails to parse counts as 0.
+        If Ris > Importo(TextBox11.Text) Then
             ' The new envelope's ID is taken as the highest ID in Table08. This holds only if no
             ' other row was inserted since the INSERT above.
             MiaStringa = "SELECT MAX(ID) FROM Table08 WHERE 1"
