@@ -14,6 +14,10 @@ Public Class zStoricoMerce
         DataGridView1.Columns(0).Visible = False
     End Sub
 
+    Private Sub StoricoMerce_FormClosed(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
+        objConnection.Close()
+    End Sub
+
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         storico()
     End Sub
@@ -24,7 +28,7 @@ Public Class zStoricoMerce
         'PULISCO LA GRIGLIA
         DataGridView1.Rows.Clear()
 
-        ' The connection stays open after each search and is reused by the next click.
+        ' The connection stays open after each search and is reused by the next click until the form closes.
         If objConnection.State = ConnectionState.Closed Then
             objConnection.Open()
         End If
@@ -112,6 +116,7 @@ Public Class zStoricoMerce
                 Dim SQL1 As String = "SELECT * FROM Movimenti WHERE Merce=" & merceID
                 Dim cmd1 As New MySqlCommand(SQL1, objConnection)
                 Dim myReader1 As MySqlDataReader = cmd1.ExecuteReader()
+                Try
                 For j As Integer = 0 To numMovimenti - 1
                     myReader1.Read()
                     DataGridView1.Rows.Item(j).Cells(0).Value = myReader1(0)
@@ -120,22 +125,31 @@ Public Class zStoricoMerce
                     ' Column 5 names the warehouse for CARICO and column 6 for SCARICO. A
                     ' SPOSTAMENTO shows column 5 first, then column 6.
                     If myReader1(3).ToString() = "CARICO" Then
-                        text = "Effettuato CARICO di n°" & myReader1(4).ToString() & " ''" & descrizione & "'' nel magazzino " & numMagazzini(CInt(myReader1(5))).ToString.ToUpper()
+                        text = "Effettuato CARICO di n°" & myReader1(4).ToString() & " ''" & descrizione & "'' nel magazzino " & nomeMagazzino(numMagazzini, CInt(myReader1(5))).ToString.ToUpper()
                     End If
                     If myReader1(3).ToString() = "SCARICO" Then
-                        text = "Effettuato SCARICO di n°" & myReader1(4).ToString() & " ''" & descrizione & "'' dal magazzino " & numMagazzini(CInt(myReader1(6))).ToString.ToUpper()
+                        text = "Effettuato SCARICO di n°" & myReader1(4).ToString() & " ''" & descrizione & "'' dal magazzino " & nomeMagazzino(numMagazzini, CInt(myReader1(6))).ToString.ToUpper()
                     End If
                     If myReader1(3).ToString() = "SPOSTAMENTO" Then
-                        text = "Effettuato SPOSTAMENTO di n°" & myReader1(4).ToString() & " ''" & descrizione & "'' dal magazzino " & numMagazzini(CInt(myReader1(5))).ToString.ToUpper() & " al magazzino " & numMagazzini(CInt(myReader1(6))).ToString.ToUpper()
+                        text = "Effettuato SPOSTAMENTO di n°" & myReader1(4).ToString() & " ''" & descrizione & "'' dal magazzino " & nomeMagazzino(numMagazzini, CInt(myReader1(5))).ToString.ToUpper() & " al magazzino " & nomeMagazzino(numMagazzini, CInt(myReader1(6))).ToString.ToUpper()
                     End If
 
                     DataGridView1.Rows.Item(j).Cells(2).Value = text
                 Next
+                Finally
                 myReader1.Close()
+                End Try
             End If
         End If
         'FINE PER MULTIMAGAZZINO ____________________________________________________________________
 
     End Sub
+
+    Private Function nomeMagazzino(ByVal numMagazzini() As String, ByVal id As Integer) As String
+        If id < numMagazzini.Length Then
+            Return numMagazzini(id)
+        End If
+        Return "non più presente."
+    End Function
 
 End Class
