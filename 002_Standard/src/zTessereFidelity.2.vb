@@ -11,6 +11,7 @@ Partial Public Class zTessereFidelity
         Dim comand As MySql.Data.MySqlClient.MySqlCommand
         Dim adattatore As MySql.Data.MySqlClient.MySqlDataAdapter
         Dim puntiff As Integer = 0
+        Dim eseguito As Boolean = False
 
         ' objConnection is shared and may already be open; it is closed again at the end of this
         ' handler.
@@ -249,6 +250,7 @@ Partial Public Class zTessereFidelity
 
                     ' Reloads the card so the text boxes match the updated row; the next operation
                     ' computes from them.
+                    eseguito = True
                     caricadatifidelity()
 
                 End If
@@ -363,6 +365,7 @@ Partial Public Class zTessereFidelity
                 End Select
 
                 ' Refreshes the display so it shows the zeroed column.
+                eseguito = True
                 caricadatifidelity()
             End If
 
@@ -376,6 +379,7 @@ Partial Public Class zTessereFidelity
         If objConnection.State = ConnectionState.Closed Then objConnection.Open()
 
         ' The user name in the log is taken from the main form's TextBox6.
+        If eseguito Then
         Dim parola As String = Principale.TextBox6.Text
 
         ' The log insert comes after the If/ElseIf/Else block and is not inside any of its
@@ -392,6 +396,7 @@ Partial Public Class zTessereFidelity
         comand2.Parameters.AddWithValue("@utente", parola)
         Dim adattatore2 As MySql.Data.MySqlClient.MySqlDataAdapter
         adattatore2 = comand2.ExecuteScalar()
+        End If
 
         ' Leaves the shared connection closed, matching the open at the start of the handler.
         If objConnection.State = ConnectionState.Open Then objConnection.Close()
