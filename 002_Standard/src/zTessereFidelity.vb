@@ -24,6 +24,7 @@ Partial Public Class zTessereFidelity
         Dim sql As String
         Dim riga As Integer = 0
         ComboBox4.Items.Clear()
+        ComboBox5.Items.Clear()
         ' The connection is opened only when it is closed, so an open one is reused. It is closed
         ' again at the end.
         If Not objConnection.State = ConnectionState.Closed Then
@@ -40,6 +41,7 @@ Partial Public Class zTessereFidelity
             sql = "SELECT Codice,IDCliente FROM TessereFidelity"
             Dim objCommandbis As New MySql.Data.MySqlClient.MySqlCommand(sql, objConnection)
             Dim objDataReadertris As MySql.Data.MySqlClient.MySqlDataReader = objCommandbis.ExecuteReader
+            Try
             ' The loop runs once for each card counted by the first query.
             For i = 0 To righe - 1
                 objDataReadertris.Read()
@@ -85,7 +87,15 @@ Partial Public Class zTessereFidelity
                     '-----------------------------------------------------------------------------------------
                 End If
             Next i
-            objDataReadertris.Close()
+            Finally
+                objDataReadertris.Close()
+                If objConnectionbis.State = ConnectionState.Open Then
+                    objConnectionbis.Close()
+                End If
+                If objConnection.State = ConnectionState.Open Then
+                    objConnection.Close()
+                End If
+            End Try
         Else
             ComboBox4.Enabled = False
             ComboBox5.Enabled = False
