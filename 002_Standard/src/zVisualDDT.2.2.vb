@@ -275,7 +275,7 @@ err_control:
         'GESTORE CLIENTI E FORNITORI
         Dim IDDDT As Integer
 
-        strSQL = "SELECT * FROM Fornitori WHERE ID=" & CLIENTE(ComboBox1.SelectedIndex) & ""
+        strSQL = "SELECT * FROM Fornitori WHERE ID=" & CLIENTE(ComboBox8.SelectedIndex) & ""
         objcommand = New MySqlCommand(strSQL, objConnection)
         mydata = objcommand.ExecuteReader
         mydata.Read()
@@ -291,7 +291,7 @@ err_control:
         TextBox18.Text = (mydata(11)).ToString
         TextBox8.Text = (mydata(17)).ToString
         TextBox9.Text = (mydata(4)).ToString
-        TextBox6.Text = CLIENTE(ComboBox1.SelectedIndex)
+        TextBox6.Text = CLIENTE(ComboBox8.SelectedIndex)
         TextBox22.Text = (mydata(31)).ToString
         mydata.Close()
 
@@ -329,6 +329,12 @@ err_control:
         End If
         Exit Sub
 err_control:
+        If mydata IsNot Nothing AndAlso Not mydata.IsClosed Then mydata.Close()
+        If mydata2 IsNot Nothing AndAlso Not mydata2.IsClosed Then mydata2.Close()
+        If mydata3 IsNot Nothing AndAlso Not mydata3.IsClosed Then mydata3.Close()
+        If objConnection.State = ConnectionState.Open Then
+            objConnection.Close()
+        End If
         If Err.Number <> 0 Then
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             'SCRIVO NEL LOG DEGLI ERRORI
