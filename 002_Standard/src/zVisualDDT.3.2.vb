@@ -133,6 +133,9 @@ Errore_di_riempimento:
             Dim Contenuto As String = Application.StartupPath + "\Error.log"
             IO.File.AppendAllText(Contenuto, DateTime.Now.Day.ToString + "/" + DateTime.Now.Month.ToString + "/" + _
                    DateTime.Now.Year.ToString + " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " + Err.Number.ToString + " Line:" + Err.Erl.ToString + " in Form " + Me.Name.ToString + " - Descrizione Tecnica: " + Err.Description + vbCrLf)
+            If objConnection.State <> ConnectionState.Closed Then
+                objConnection.Close()
+            End If
 
             Exit Sub
         End If
@@ -191,6 +194,9 @@ Errore_di_riempimento:
             Dim Contenuto As String = Application.StartupPath + "\Error.log"
             IO.File.AppendAllText(Contenuto, DateTime.Now.Day.ToString + "/" + DateTime.Now.Month.ToString + "/" + _
                     DateTime.Now.Year.ToString + " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " + Err.Number.ToString + " Line:" + Err.Erl.ToString + " in Form " + Me.Name.ToString + " - Descrizione Tecnica: " + Err.Description + vbCrLf)
+            If objConnection.State <> ConnectionState.Closed Then
+                objConnection.Close()
+            End If
 
             Exit Sub
         End If
