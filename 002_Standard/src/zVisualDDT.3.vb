@@ -59,6 +59,7 @@ Partial Public Class zVisualDDT
         Dim TITOLO2 As New Font("Arial", 10)
         Dim TITOLO3 As New Font("Arial", 16, FontStyle.Bold)
         Dim TITOLOPICCOLISSIMO As New Font("Arial", 7, FontStyle.Bold)
+        Dim logo As Image = Nothing
         ' The background form is drawn first so that all the text lands on top of it. Errors are
         ' still ignored at this point, so a missing image does not stop the page.
         e.Graphics.DrawImage(ArcImg.PictureBox1.Image, 0, 0, 800, 1200)
@@ -76,7 +77,8 @@ Partial Public Class zVisualDDT
         ' When the logo file exists, the header is printed in small type under the logo. Otherwise
         ' it is printed in larger type at the top of the page.
         If System.IO.File.Exists(dove) Then
-            e.Graphics.DrawImage(Image.FromFile(dove), 40, 10, 200, 100)
+            logo = Image.FromFile(dove)
+            e.Graphics.DrawImage(logo, 40, 10, 200, 100)
             Dim str As String
             str = (myrreader(1)).ToString
             e.Graphics.DrawString(str, TITOLOPICCOLISSIMO, Brushes.Black, 40, 111)
@@ -488,11 +490,32 @@ Partial Public Class zVisualDDT
         End If
 fineErrore:
         If Err.Number <> 0 Then
+            STARTC = 0
+            ENDC = 0
+            NumPagParziale = 1
+            NumeroRighe = DataGridView1.Rows.Count
+            NumPagine = CInt(Int(1 + ((DataGridView1.Rows.Count / 20) - 0.01)))
+            RIGHEfatte = 0
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             ' Appends one line per error to Error.log in the startup folder, with the date as
             ' day/month/year.
             System.IO.File.AppendAllText(Application.StartupPath & "\Error.log", Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
         End If
+        If myrreader IsNot Nothing AndAlso Not myrreader.IsClosed Then
+            myrreader.Close()
+        End If
+        If objConnection.State = ConnectionState.Open Then
+            objConnection.Close()
+        End If
+        If logo IsNot Nothing Then
+            logo.Dispose()
+        End If
+        COLONNA1.Dispose()
+        COLONNA2.Dispose()
+        TITOLO1.Dispose()
+        TITOLO2.Dispose()
+        TITOLO3.Dispose()
+        TITOLOPICCOLISSIMO.Dispose()
     End Sub
 
 End Class
