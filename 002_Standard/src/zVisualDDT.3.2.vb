@@ -302,10 +302,11 @@ Errore_di_riempimento:
             Button6.Enabled = False
         End If
 
+        Dim righe As Integer = DataGridView1.Rows.Count
         inserisciriga()
         ' The totals depend on the row that was just inserted, so this call must follow
-        ' inserisciriga.
-        aggiornatotali()
+        ' inserisciriga. A line that inserisciriga removes again adds no totals.
+        If DataGridView1.Rows.Count > righe Then aggiornatotali()
     End Sub
 
     Private Sub aggiornatotali()

@@ -12,10 +12,11 @@ Partial Public Class zVisualDDT
 
         Dim resto
         Dim subtot As Double
+        Dim nuovaRiga As Integer = -1
 
-        ' The row is added before any value is parsed, so if a later step fails, a partly filled
-        ' row stays in the grid.
-        DataGridView1.Rows.Add(1)
+        ' The row is added before any value is parsed, so if a later step fails, the error handler
+        ' removes the partly filled row from the grid.
+        nuovaRiga = DataGridView1.Rows.Add(1)
 
         ' Exactly one comma means the price already has decimals. Otherwise ",00" is appended, so
         ' "12" is shown as "12,00".
@@ -76,6 +77,7 @@ Partial Public Class zVisualDDT
         Exit Sub
 ' Errors show a message and append one line to Error.log in the application's startup folder.
 Errore:
+        If nuovaRiga >= 0 AndAlso nuovaRiga < DataGridView1.Rows.Count Then DataGridView1.Rows.RemoveAt(nuovaRiga)
         If Err.Number <> 0 Then
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim path As String = Application.StartupPath & "\Error.log"
@@ -260,6 +262,8 @@ Errore:
         End If
         Exit Sub
 Errore:
+        If Not objReader Is Nothing AndAlso Not objReader.IsClosed Then objReader.Close()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
         If Err.Number <> 0 Then
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim path As String = Application.StartupPath & "\Error.log"
