@@ -81,6 +81,8 @@ Partial Public Class zVisualDDT
         If objConnection.State = ConnectionState.Open Then objConnection.Close()
         Exit Sub
 gestione_errore:
+        If objDataReader IsNot Nothing AndAlso Not objDataReader.IsClosed Then objDataReader.Close()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
         ' The log line's day, month, hour and minute are not zero-padded.
         MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbNewLine & _
                  "Contattare il Fornitore del Software per segnalare l'errore.")
@@ -116,6 +118,8 @@ gestione_errore:
         If objConnection.State = ConnectionState.Open Then objConnection.Close()
         Exit Sub
 gestione_errore:
+        If objDataReader IsNot Nothing AndAlso Not objDataReader.IsClosed Then objDataReader.Close()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
         MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbNewLine & _
                  "Contattare il Fornitore del Software per segnalare l'errore.")
         ' Scrive nel file di Log l'eventuale errore comparso all'interno del programma
@@ -258,7 +262,7 @@ gestione_errore:
         Dim TextBox14D As Double, costo As Double, tot As Double
         TextBox14D = TextBox14.Text
         costo = TextBox12.Text
-        tot = costo + TextBox14D
+        tot = costo * TextBox10.Text
         If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And TextBox14D <= tot Then
             Button5.Enabled = True
         Else
@@ -271,9 +275,8 @@ gestione_errore:
         Dim TextBox14D As Double, costo As Double, tot As Double
         TextBox14D = TextBox14.Text
         costo = TextBox12.Text
-        ' Here tot is price plus TextBox14, so the last test holds for any non-negative price. On
-        ' this path the check depends only on the fields being filled.
-        tot = costo + TextBox14D
+        ' Here tot is quantity × price, the same limit used by the text field handlers.
+        tot = costo * TextBox10.Text
         If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And TextBox14D <= tot Then
             Button5.Enabled = True
         Else
