@@ -4,7 +4,7 @@ Partial Public Class zVisualDDT
 
     Private Sub emettifattura()
 
-        ' Any runtime error jumps to HandlerError. No transaction is opened, so statements that
+        ' Any runtime error jumps to HandlerError. Only the line-item replacement runs in a transaction, so other statements that
         ' have already run stay in the database when a later step fails.
         On Error GoTo HandlerError
         Dim Nome As String
@@ -19,6 +19,7 @@ Partial Public Class zVisualDDT
         Dim Reg As String
         Dim Pagam As String
         Dim IVA As Double
+        Dim Transazione As MySqlTransaction = Nothing
 
 
         Dim comando As New MySqlCommand
@@ -49,11 +50,11 @@ Partial Public Class zVisualDDT
         rdC.Close()
 
         Dim Comando1 As MySqlCommand
-        Comando1 = New MySqlCommand("UPDATE DDT SET (Numero=@Numero,Giorno=@Giorno,Mese=@Mese,Anno=@Anno,Pagamento=@Pagamento,ST=@ST,SIN=@SIN,SIM=@SIM) WHERE ID=@ID", objConnection)
+        Comando1 = New MySqlCommand("UPDATE DDT SET Numero=@Numero,Giorno=@Giorno,Mese=@Mese,Anno=@Anno,Pagamento=@Pagamento,ST=@ST,SIN=@SIN,SIM=@SIM WHERE ID=@ID", objConnection)
         Comando1.Parameters.AddWithValue("@Numero", ComboBox7.Text)
         Comando1.Parameters.AddWithValue("@Giorno", GIORNO)
         Comando1.Parameters.AddWithValue("@Mese", ComboBox9.Text)
-        Comando1.Parameters.AddWithValue("@Anno", ComboBox9.Text)
+        Comando1.Parameters.AddWithValue("@Anno", ComboBox1.Text)
         Comando1.Parameters.AddWithValue("@Pagamento", ComboBox4.Text)
         Comando1.Parameters.AddWithValue("@ST", TextBox15.Text)
         Comando1.Parameters.AddWithValue("@SIN", TextBox16.Text)
@@ -83,7 +84,7 @@ Partial Public Class zVisualDDT
 
         rdB.Close()
         Dim comando2 As MySqlCommand
-        comando2 = New MySqlCommand("UPDATE IntestazioneDDT SET (Nome=@Nome,Via=@Via,N=@N,CAP=@CAP,Citta=@Citta,Stato=@Stato,Piva=@Piva,CF=@CF,Reg=@Reg,Logo=@Logo) WHERE Fattura=@Fattura", objConnection)
+        comando2 = New MySqlCommand("UPDATE IntestazioneDDT SET Nome=@Nome,Via=@Via,N=@N,CAP=@CAP,Citta=@Citta,Stato=@Stato,Piva=@Piva,CF=@CF,Reg=@Reg,Logo=@Logo WHERE Fattura=@Fattura", objConnection)
         comando2.Parameters.AddWithValue("@Nome", Nome)
         comando2.Parameters.AddWithValue("@Via", Indir)
         comando2.Parameters.AddWithValue("@N", Num)
@@ -98,19 +99,21 @@ Partial Public Class zVisualDDT
         Dim datAd As MySqlDataAdapter
         datAd = comando2.ExecuteScalar
 
-        ' CLIENTE must hold an ID for every entry of ComboBox1 at the same index. A SelectedIndex
+        ' CLIENTE must hold an ID for every entry of ComboBox8 at the same index. A SelectedIndex
         ' of -1 or one past the array's end raises an error and goes to the handler.
-        Comando1 = New MySqlCommand("SELECT count(*) FROM Fornitori WHERE ID=" & CLIENTE(ComboBox1.SelectedIndex) & "", objConnection)
+        Comando1 = New MySqlCommand("SELECT count(*) FROM Fornitori WHERE ID=" & CLIENTE(ComboBox8.SelectedIndex) & "", objConnection)
         Dim rds As MySqlDataReader
 
         rds = Comando1.ExecuteReader()
         rds.Read()
+        Dim Conteggio As Object = rds.Item(0)
+        rds.Close()
 
 
         ' A count of 1 means the customer record still exists. Any other count falls back to the
         ' values shown on the form.
-        If rds.Item(0) = 1 Then
-            Comando1 = New MySqlCommand("SELECT * FROM Fornitori WHERE ID=" & CLIENTE(ComboBox1.SelectedIndex) & "", objConnection)
+        If Conteggio = 1 Then
+            Comando1 = New MySqlCommand("SELECT * FROM Fornitori WHERE ID=" & CLIENTE(ComboBox8.SelectedIndex) & "", objConnection)
             Dim rdF As MySqlDataReader
             rdF = Comando1.ExecuteReader()
             rdF.Read()
@@ -139,7 +142,7 @@ Partial Public Class zVisualDDT
             End If
 
 
-            Comando1 = New MySqlCommand("UPDATE ClienteDDT SET (Nome=@Nome,Via=@Via,N=@N,CAP=@CAP,Città=@Citta,Piva=@Piva,CF=@CF,Stato=@Stato,Prov=@Prov,Intestazione=@Intestazione)  WHERE Fattura=@Fattura", objConnection)
+            Comando1 = New MySqlCommand("UPDATE ClienteDDT SET Nome=@Nome,Via=@Via,N=@N,CAP=@CAP,Città=@Citta,Piva=@Piva,CF=@CF,Stato=@Stato,Prov=@Prov,Intestazione=@Intestazione  WHERE Fattura=@Fattura", objConnection)
             Comando1.Parameters.AddWithValue("@Nome", Nome)
             Comando1.Parameters.AddWithValue("@Via", Indir)
             Comando1.Parameters.AddWithValue("@N", Num)
@@ -168,7 +171,7 @@ Partial Public Class zVisualDDT
                 int1 = "CN"
             End If
 
-            Comando1 = New MySqlCommand("UPDATE ClienteDDT SET (Nome=@Nome,Via=@Via,N=@N,CAP=@CAP,Città=@Citta,Piva=@Piva,CF=@CF,Stato=@Stato,Prov=@Prov,Intestazione=@Intestazione) WHERE Fattura=@Fattura", objConnection)
+            Comando1 = New MySqlCommand("UPDATE ClienteDDT SET Nome=@Nome,Via=@Via,N=@N,CAP=@CAP,Città=@Citta,Piva=@Piva,CF=@CF,Stato=@Stato,Prov=@Prov,Intestazione=@Intestazione WHERE Fattura=@Fattura", objConnection)
             Comando1.Parameters.AddWithValue("@Nome", ComboBox1.Text)
             Comando1.Parameters.AddWithValue("@Via", TextBox8.Text)
             Comando1.Parameters.AddWithValue("@N", TextBox3.Text)
@@ -187,7 +190,9 @@ Partial Public Class zVisualDDT
 
         ' Line items are replaced wholesale: all rows for this note are deleted and every grid row
         ' is inserted again. A row removed from the grid disappears from the table.
+        Transazione = objConnection.BeginTransaction()
         Comando1 = New MySqlCommand("DELETE FROM ContenutoDDT WHERE Fattura=" & ID & "", objConnection)
+        Comando1.Transaction = Transazione
         Dim ADATT As MySqlDataAdapter
         ADATT = Comando1.ExecuteScalar
 
@@ -223,6 +228,7 @@ Partial Public Class zVisualDDT
 
 
             Comando1 = New MySqlCommand("INSERT INTO ContenutoDDT (Fattura,Descrizione,Un,Quantità,PrezzoUni,AliquotaIVA,Sconto) VALUES (@Fattura,@Descrizione,@Un,@Quantita,@PrezzoUni,@AliquotaIVA,@Sconto)", objConnection)
+            Comando1.Transaction = Transazione
             Comando1.Parameters.AddWithValue("@Fattura", ID)
             Comando1.Parameters.AddWithValue("@Descrizione", DESC)
             Comando1.Parameters.AddWithValue("@Un", UN)
@@ -234,6 +240,8 @@ Partial Public Class zVisualDDT
             Comando1.Parameters.AddWithValue("@Sconto", scontoass)
             ADATT = Comando1.ExecuteScalar
         Next
+        Transazione.Commit()
+        Transazione = Nothing
         ' Reopens the connection only if it was closed, so the log insert always has an open
         ' connection.
         If objConnection.State = ConnectionState.Closed Then
@@ -276,6 +284,10 @@ Partial Public Class zVisualDDT
 ' Shows the error number and appends one line to Error.log in the startup folder. Err.Erl is 0
 ' because no statement carries a line number.
 HandlerError:
+        If Transazione IsNot Nothing AndAlso objConnection.State = ConnectionState.Open Then Transazione.Rollback()
+        If objConnection.State = ConnectionState.Open Then
+            objConnection.Close()
+        End If
         If Err.Number <> 0 Then
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             ' The date in the log line is day/month/year without zero padding, e.g. 3/7/2014.
@@ -299,8 +311,8 @@ HandlerError:
 
     Private Sub TextBox15_MouseClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBox15.MouseClick
 
-        If TextBox12.Text = "0,00" Then
-            TextBox12.Text = ""
+        If TextBox15.Text = "0,00" Then
+            TextBox15.Text = ""
         End If
     End Sub
 
@@ -316,8 +328,8 @@ HandlerError:
 
     Private Sub TextBox16_MouseClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBox16.MouseClick
 
-        If TextBox12.Text = "0,00" Then
-            TextBox12.Text = ""
+        If TextBox16.Text = "0,00" Then
+            TextBox16.Text = ""
         End If
     End Sub
 
@@ -333,8 +345,8 @@ HandlerError:
 
     Private Sub TextBox17_MouseClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBox17.MouseClick
 
-        If TextBox12.Text = "0,00" Then
-            TextBox12.Text = ""
+        If TextBox17.Text = "0,00" Then
+            TextBox17.Text = ""
         End If
     End Sub
 
