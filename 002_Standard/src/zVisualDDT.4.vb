@@ -306,9 +306,10 @@ gestione_errore:
             Button6.Enabled = False
         End If
         ' Order matters: aggiornatotali reads the last row of DataGridView1, so the line must be
-        ' inserted first.
+        ' inserted first. A line that inserisciriga refuses adds no row and no totals.
+        Dim righe As Integer = DataGridView1.Rows.Count
         inserisciriga()
-        aggiornatotali()
+        If DataGridView1.Rows.Count > righe Then aggiornatotali()
     End Sub
 
     ''' <summary>

@@ -9,6 +9,7 @@ Partial Public Class zVisualDDT
     Private Sub inserisciriga()
         On Error GoTo ErrorHandler
         ' Every cell below is written to the last row, taken to be the one just added.
+        Dim SCONTO As Double = 1 * TextBox14.Text
         DataGridView1.Rows.Add(1)
         Dim VIRGOLA
         ' Exactly one comma leaves the text as typed; otherwise ",00" is appended, so "25" becomes
@@ -33,9 +34,9 @@ Partial Public Class zVisualDDT
         End If
         If UBound(Split(TextBox14.Text, ",")) = 1 Then VIRGOLA = "" Else VIRGOLA = ",00"
         ' 1 * turns the discount text into a number before the comma check result is appended; an
-        ' empty or non-numeric discount raises an error here, and the row added above keeps only
-        ' the cells set so far.
-        DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value = 1 * TextBox14.Text & VIRGOLA
+        ' empty or non-numeric discount raises an error before the row is added, so no row is left
+        ' half filled.
+        DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value = SCONTO & VIRGOLA
         DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(5).Value = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(1).Value * DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(4).Value
         Dim TotaleRiga As Double
         ' The discount in cell 7 is an amount subtracted before VAT, not a percentage.
@@ -202,7 +203,7 @@ ErrorHandler:
         Dim COMANDO As New MySqlCommand(SQL, objConnection)
         ' The code is passed as a parameter, so its text never becomes part of the SQL.
         COMANDO.Parameters.AddWithValue("@CodInterno", STRINGA)
-        Dim DataReader As MySqlDataReader
+        Dim DataReader As MySqlDataReader = Nothing
         DataReader = COMANDO.ExecuteReader()
         ' The result of Read is not checked; when no material has this code, reading the columns
         ' raises an error and both text boxes keep their previous values.
@@ -215,6 +216,8 @@ ErrorHandler:
         If objConnection.State = ConnectionState.Open Then objConnection.Close()
         Exit Sub
 ErrorHandler:
+        If DataReader IsNot Nothing AndAlso Not DataReader.IsClosed Then DataReader.Close()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
         If Err.Number <> 0 Then
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim FILENAME As String = System.Windows.Forms.Application.StartupPath & "\Error.log"
