@@ -196,9 +196,9 @@ Err_:   'gestisce durante runtime gli errori imprevisti
         If objConnection.State = ConnectionState.Closed Then
             objConnection.Open()
         End If
+        Dim RdIVA As MySqlDataReader = Nothing
         Try
             Dim strSQLFattura As Object
-            Dim RdIVA As MySqlDataReader
             Dim ComIVA As MySqlCommand
             'carico nella datagrid le aliquote impostate
             strSQLFattura = "SELECT iva1,iva2,iva3,iva4 FROM IvaFatture WHERE IDfattura=" & IDF & ""
@@ -217,6 +217,7 @@ Err_:   'gestisce durante runtime gli errori imprevisti
 
             RdIVA.Close()
         Catch ex As Exception
+            If RdIVA IsNot Nothing Then RdIVA.Close()
             'se non ci sono non le carica
             DataGridView2.Rows(0).Cells(1).Value = FIVA1 & "%"
             DataGridView2.Rows(1).Cells(1).Value = FIVA2 & "%"
