@@ -104,8 +104,10 @@ Partial Public Class zVisualDDT
 
 errorHandler:
 
-        ' Every error exit leaves this method without closing objConnection; the next caller
-        ' reopens it only if it is Closed.
+        ' Every error exit closes objConnection, which also closes any reader still open on it.
+        If objConnection.State = ConnectionState.Open Then
+            objConnection.Close()
+        End If
         If Err.Number <> 0 Then
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim fileLogPath As String = Application.StartupPath & "\Error.log"
@@ -303,6 +305,12 @@ errorHandler:
                                                Err.Description & _
                                                vbCrLf)
 
+            If objConnection.State = ConnectionState.Open Then
+                objConnection.Close()
+            End If
+            If objConnectionbis.State = ConnectionState.Open Then
+                objConnectionbis.Close()
+            End If
             Exit Sub
         End If
 
@@ -419,7 +427,7 @@ errorHandler:
 
         ' One invoice row per DDT row, four rows in DataGridView2 (one per FIVA1..FIVA4, indexes
         ' 0..3) and one grand-total row in DataGridView3.
-        zInsFattura.DataGridView1.Rows.Add(x2)
+        If x2 > 0 Then zInsFattura.DataGridView1.Rows.Add(x2)
         zInsFattura.DataGridView2.Rows.Add(4)
         zInsFattura.DataGridView3.Rows.Add(1)
 
@@ -457,17 +465,17 @@ errorHandler:
             ' "* 1" forces a numeric result. Adding an empty cell to the string "12,5" yields the
             ' string "12,5", and multiplying by 1 turns it into 12.5. Conversions follow the
             ' current culture.
-            zInsFattura.DataGridView2.Rows(ip_pos).Cells(0).Value = (zInsFattura.DataGridView2.Rows(ip_pos).Cells(0).Value + zInsFattura.DataGridView1.Rows(zInsFattura.DataGridView1.Rows.Count - 1).Cells(5).Value) * 1
+            zInsFattura.DataGridView2.Rows(ip_pos).Cells(0).Value = (zInsFattura.DataGridView2.Rows(ip_pos).Cells(0).Value + zInsFattura.DataGridView1.Rows(ip).Cells(5).Value) * 1
             ' Here "* 1" binds to the added cell alone, converting it to a number before "+". Two
             ' strings such as "12" + "3" would otherwise concatenate to "123" instead of giving
             ' 15.
-            zInsFattura.DataGridView2.Rows(ip_pos).Cells(2).Value = zInsFattura.DataGridView2.Rows(ip_pos).Cells(2).Value + zInsFattura.DataGridView1.Rows(zInsFattura.DataGridView1.Rows.Count - 1).Cells(7).Value * 1
-            zInsFattura.DataGridView2.Rows(ip_pos).Cells(3).Value = (zInsFattura.DataGridView2.Rows(ip_pos).Cells(3).Value + zInsFattura.DataGridView1.Rows(zInsFattura.DataGridView1.Rows.Count - 1).Cells(8).Value) * 1
+            zInsFattura.DataGridView2.Rows(ip_pos).Cells(2).Value = zInsFattura.DataGridView2.Rows(ip_pos).Cells(2).Value + zInsFattura.DataGridView1.Rows(ip).Cells(7).Value * 1
+            zInsFattura.DataGridView2.Rows(ip_pos).Cells(3).Value = (zInsFattura.DataGridView2.Rows(ip_pos).Cells(3).Value + zInsFattura.DataGridView1.Rows(ip).Cells(8).Value) * 1
 
             ' DataGridView3 accumulates the same amounts as cells 2 and 3 of DataGridView2, but
             ' across all rates.
-            zInsFattura.DataGridView3.Rows(0).Cells(0).Value = zInsFattura.DataGridView3.Rows(0).Cells(0).Value + zInsFattura.DataGridView1.Rows(zInsFattura.DataGridView1.Rows.Count - 1).Cells(7).Value * 1
-            zInsFattura.DataGridView3.Rows(0).Cells(1).Value = zInsFattura.DataGridView3.Rows(0).Cells(1).Value + zInsFattura.DataGridView1.Rows(zInsFattura.DataGridView1.Rows.Count - 1).Cells(8).Value * 1
+            zInsFattura.DataGridView3.Rows(0).Cells(0).Value = zInsFattura.DataGridView3.Rows(0).Cells(0).Value + zInsFattura.DataGridView1.Rows(ip).Cells(7).Value * 1
+            zInsFattura.DataGridView3.Rows(0).Cells(1).Value = zInsFattura.DataGridView3.Rows(0).Cells(1).Value + zInsFattura.DataGridView1.Rows(ip).Cells(8).Value * 1
 
 
         Next
