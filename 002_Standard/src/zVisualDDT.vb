@@ -91,6 +91,9 @@ Error_Handler:
         ' Day, month, hour and minute are written without zero padding, for example 9:7 for seven
         ' past nine.
         IO.File.AppendAllText((Application.StartupPath()) & "\Error.log", Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbNewLine)
+        If objConnection IsNot Nothing AndAlso objConnection.State <> ConnectionState.Closed Then
+            objConnection.Close()
+        End If
         Exit Sub
 
     End Sub
@@ -144,16 +147,16 @@ Error_Handler:
             sqlstr = "SELECT distinct(Anno) FROM DDT ORDER BY ANNO DESC"
             Dim cb1 As MySql.Data.MySqlClient.MySqlCommand = New MySql.Data.MySqlClient.MySqlCommand(sqlstr, objConnection)
             Dim dr1 As MySql.Data.MySqlClient.MySqlDataReader = cb1.ExecuteReader()
-            ' Reads exactly conta rows; Read is never checked, so a year added between the two
-            ' queries is not shown, and one removed makes Item fail on an exhausted reader.
+            ' Reads at most conta rows and stops when the reader runs out, so a year added between
+            ' the two queries is not shown, and one removed just shortens the list.
             For i As Integer = 0 To conta - 1
-                dr1.Read()
+                If Not dr1.Read() Then Exit For
                 Me.ComboBox10.Items.Add(dr1.Item(0).ToString)
             Next
             dr1.Close()
-            ' Index 0 is the newest year because of ORDER BY ANNO DESC; it is set only when conta
-            ' is not zero, since selecting index 0 in an empty list throws.
-            Me.ComboBox10.SelectedIndex = 0
+            ' Index 0 is the newest year because of ORDER BY ANNO DESC; it is set only when the list
+            ' holds an item, since selecting index 0 in an empty list throws.
+            If Me.ComboBox10.Items.Count > 0 Then Me.ComboBox10.SelectedIndex = 0
 
         End If
         If objConnection.State = ConnectionState.Open Then
@@ -198,7 +201,7 @@ Error_Handler:
             Dim dr1 As MySql.Data.MySqlClient.MySqlDataReader = cb1.ExecuteReader()
 
             For i As Integer = 0 To nrighe - 1
-                dr1.Read()
+                If Not dr1.Read() Then Exit For
                 ComboBox1.Items.Add(dr1.Item(0))
             Next
             dr1.Close()
@@ -223,6 +226,9 @@ Error_Handler:
 Error_Handler:
         MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbNewLine + "Contattare il Fornitore del Software per segnalare l'errore.")
         IO.File.AppendAllText((Application.StartupPath()) & "\Error.log", Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbNewLine)
+        If objConnection IsNot Nothing AndAlso objConnection.State <> ConnectionState.Closed Then
+            objConnection.Close()
+        End If
         Exit Sub
 
     End Sub
@@ -257,7 +263,7 @@ Error_Handler:
 
 
             For i As Integer = 0 To nrighe - 1
-                dr1.Read()
+                If Not dr1.Read() Then Exit For
                 ComboBox5.Items.Add(dr1.Item(0))
             Next
             dr1.Close()
@@ -272,6 +278,9 @@ Error_Handler:
 Error_Handler:
         MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbNewLine + "Contattare il Fornitore del Software per segnalare l'errore.")
         IO.File.AppendAllText((Application.StartupPath()) & "\Error.log", Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbNewLine)
+        If objConnection IsNot Nothing AndAlso objConnection.State <> ConnectionState.Closed Then
+            objConnection.Close()
+        End If
         Exit Sub
 
     End Sub
