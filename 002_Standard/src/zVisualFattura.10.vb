@@ -27,12 +27,13 @@ Partial Public Class zVisualFattura
 
         Dim FattureOnlineCnSel As MySqlConnection = New MySqlConnection("Data Source=" + Principale.TextBoxDominioFatture.Text + ";Database=" + Principale.TextBoxDataBaseFatture.Text + ";User=" + Principale.TextBoxUserFatture.Text + ";Password=" + Principale.TextBoxPassFatture.Text + ";Connect Timeout=30;")
 
+        Dim re As MySqlDataReader = Nothing
+
         Try
             If FattureOnlineCnSel.State = ConnectionState.Closed Then
                 FattureOnlineCnSel.Open()
             End If
 
-            Dim re As MySqlDataReader
 
             Dim nRowsCCC As Integer
             Dim CommandSelectCCC
@@ -73,6 +74,13 @@ Partial Public Class zVisualFattura
             ' may stay set.
             MsgBox("Unexpected error" & Str(Err.Number()) & " in Form " & Me.Name.ToString() & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             System.IO.File.AppendAllText(Application.StartupPath & "\Error.log", Date.Now.Day.ToString() & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number() & " Line:" & Err.Erl() & " in Form " & Me.Name.ToString() & " - Descrizione Tecnica: " + Err.Description() + vbCrLf)
+        Finally
+            If re IsNot Nothing AndAlso Not re.IsClosed Then
+                re.Close()
+            End If
+            If FattureOnlineCnSel.State <> ConnectionState.Closed Then
+                FattureOnlineCnSel.Close()
+            End If
         End Try
 
     End Sub
