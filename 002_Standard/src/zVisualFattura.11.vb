@@ -112,6 +112,7 @@ ERR_inserisciriga:
             Dim fileErrorLog As String
             fileErrorLog = Application.StartupPath & "\Error.log"
             File.AppendAllText(fileErrorLog, DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " " & "Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbNewLine)
+            DataGridView1.Rows.RemoveAt(DataGridView1.Rows.Count - 1)
         End If
     End Sub
     Private Sub cancellariga()
@@ -245,6 +246,8 @@ ERR_combobox5:
             Dim fileErrorLog As String
             fileErrorLog = Application.StartupPath & "\Error.log"
             File.AppendAllText(fileErrorLog, DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " " & "Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbNewLine)
+            If dr1 IsNot Nothing Then dr1.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
         End If
     End Sub
 
