@@ -312,7 +312,7 @@ dSaida:
     Private Sub ComboBox2_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox2.SelectedIndexChanged
         On Error Resume Next
         Dim TotaleRiga As Double = TextBox14.Text
-        Dim LetteraxNumeroMisure As Double = TextBox12.Text
+        Dim LetteraxNumeroMisure As Double = TextBox12.Text * 1 * TextBox10.Text
         If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And TotaleRiga <= LetteraxNumeroMisure Then
             Button5.Enabled = True
         Else
@@ -324,7 +324,7 @@ dSaida:
     Private Sub ComboBox3_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboBox3.SelectedIndexChanged
         On Error Resume Next
         Dim TotaleRiga As Double = TextBox14.Text
-        Dim LetteraxNumeroMisure As Double = TextBox12.Text
+        Dim LetteraxNumeroMisure As Double = TextBox12.Text * 1 * TextBox10.Text
         If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And TotaleRiga <= LetteraxNumeroMisure Then
             Button5.Enabled = True
         Else
