@@ -11,9 +11,11 @@ Partial Public Class zVisualFattura
     Private Sub inserisciriga()
         On Error GoTo L0
 
-        ' The row is added before any field is read, so a failing conversion below jumps to L0 and
-        ' leaves the row with only the cells set so far.
+        ' The row is added before any field is read, so a failing conversion below jumps to L0,
+        ' which removes the row again.
+        Dim rigaAggiunta As Boolean = False
         DataGridView1.Rows.Add(1)
+        rigaAggiunta = True
         Dim controllo
         ' The price gets ",00" unless it holds exactly one comma, so "12" shows as "12,00" and
         ' "12,5" stays as typed.
@@ -57,6 +59,7 @@ Partial Public Class zVisualFattura
 ' line to Error.log in the startup folder.
 L0:
         If Err.Number <> 0 Then
+            If rigaAggiunta Then DataGridView1.Rows.RemoveAt(DataGridView1.Rows.Count - 1)
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             File.AppendAllText(Application.StartupPath & "\Error.log", DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
         End If
@@ -181,6 +184,8 @@ L0:
         If objConnection.State = ConnectionState.Open Then objConnection.Close()
 L0:
         If Err.Number <> 0 Then
+            If reader IsNot Nothing AndAlso Not reader.IsClosed Then reader.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             File.AppendAllText(Application.StartupPath & "\Error.log", DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
         End If
