@@ -61,11 +61,12 @@ Partial Public Class zVisualFattura
         End If
 
 ' This label is reached both on an error and by falling through after success. On success
-' Err.Number is 0 and nothing is shown or logged. On an error the Close above is skipped, and the
-' next method reuses the connection because it opens only when it is closed.
+' Err.Number is 0 and nothing is shown or logged. On an error the Close above is skipped, so the
+' connection, and with it any open reader, is closed here instead.
 errorHandler:
         With Err()
             If .Number <> 0 Then
+                If objConnection.State <> ConnectionState.Closed Then objConnection.Close()
                 MsgBox("Unexpected error" + .Number.ToString + " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
                 File.AppendAllText(Application.StartupPath + "\Error.log", (Date.Now.Day.ToString + "/" + Date.Now.Month.ToString + "/" + Date.Now.Year.ToString + " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl() & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description + vbCrLf))
             Else
@@ -102,10 +103,10 @@ errorHandler:
         If objConnection.State = ConnectionState.Closed Then
             objConnection.Open()
         End If
+        Dim rec2 As MySqlDataReader = Nothing
         Try
             Dim strSQL2 = "SELECT iva1,iva2,iva3,iva4 FROM IvaFatture WHERE IDfattura=" & IDF & ""
             Dim cmd2 As New MySqlCommand(strSQL2, objConnection)
-            Dim rec2 As MySqlDataReader
             rec2 = cmd2.ExecuteReader
             ' If the invoice has no IvaFatture row, Read finds nothing and Item throws. The Catch
             ' then falls back to the default rates FIVA1..FIVA4. Rows 0 to 3 of DataGridView2 must
@@ -118,6 +119,7 @@ errorHandler:
             riempiiva(rec2.Item(0), rec2.Item(1), rec2.Item(2), rec2.Item(3))
             rec2.Close()
         Catch ex As Exception
+            If rec2 IsNot Nothing Then rec2.Close()
             DataGridView2.Rows(0).Cells(1).Value = FIVA1 & "%"
             DataGridView2.Rows(1).Cells(1).Value = FIVA2 & "%"
             DataGridView2.Rows(2).Cells(1).Value = FIVA3 & "%"
@@ -293,6 +295,7 @@ errorHandler:
 errorHandler:
         With Err()
             If .Number <> 0 Then
+                If objConnection.State <> ConnectionState.Closed Then objConnection.Close()
                 MsgBox("Unexpected error" + .Number.ToString + " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
                 File.AppendAllText(Application.StartupPath + "\Error.log", (Date.Now.Day.ToString + "/" + Date.Now.Month.ToString + "/" + Date.Now.Year.ToString + " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl() & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description + vbCrLf))
             Else
@@ -443,6 +446,7 @@ errorHandler:
 errorHandler:
         With Err()
             If .Number <> 0 Then
+                If objConnection.State <> ConnectionState.Closed Then objConnection.Close()
                 MsgBox("Unexpected error" + .Number.ToString + " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
                 File.AppendAllText(Application.StartupPath + "\Error.log", (Date.Now.Day.ToString + "/" + Date.Now.Month.ToString + "/" + Date.Now.Year.ToString + " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl() & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description + vbCrLf))
             Else
