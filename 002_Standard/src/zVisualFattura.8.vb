@@ -166,6 +166,9 @@ Partial Public Class zVisualFattura
         End If
         Exit Sub
 ErrorHandler:
+        If reader3 IsNot Nothing AndAlso Not reader3.IsClosed Then reader3.Close()
+        If reader2 IsNot Nothing AndAlso Not reader2.IsClosed Then reader2.Close()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
         ' Any nonzero error number is True here. The message is shown and a line is appended to
         ' Error.log in the application's startup folder.
         If Err.Number Then
@@ -340,6 +343,10 @@ ErrorHandler:
         End If
         Exit Sub
 ErrorHandler:
+        If reader IsNot Nothing AndAlso Not reader.IsClosed Then reader.Close()
+        If reader3 IsNot Nothing AndAlso Not reader3.IsClosed Then reader3.Close()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
+        If objConnectionbis.State = ConnectionState.Open Then objConnectionbis.Close()
         If Err.Number Then
             MsgBox("Unexpected error " & Err.Number.ToString & " in Form " & Me.Name.ToString & vbNewLine & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim strFilePath As String = Application.StartupPath & "\" & "Error.log"
