@@ -83,7 +83,9 @@ Partial Public Class zVisualFattura
         'AGGIUNGO IL LOGO DINAMICAMENTE 
         LogoAz = CStr(xRd(10))
         If File.Exists(LogoAz) = True Then
-            e.Graphics.DrawImage(Image.FromFile(LogoAz), 40, 10, 200, 100)
+            Dim imgLogo As Image = Image.FromFile(LogoAz)
+            e.Graphics.DrawImage(imgLogo, 40, 10, 200, 100)
+            imgLogo.Dispose()
 
 
             ss = xRd(1).ToString
@@ -183,7 +185,7 @@ Partial Public Class zVisualFattura
             End If
             e.Graphics.DrawString(ss, fontstampante2, Brushes.Black, 210, 175)
         Else
-            If ComboBox10.Text <> " " Then
+            If ComboBox11.Text <> " " Then
                 ss = ComboBox7.Text & "/" & ComboBox1.Text & "/" & ComboBox11.Text
             Else
                 ss = ComboBox7.Text & "/" & ComboBox1.Text
@@ -238,7 +240,7 @@ Partial Public Class zVisualFattura
 
         ' Pages hold 20 rows. Only the last page runs to NumeroRighe. With 45 rows, pages cover
         ' rows 0-19, 20-39 and 40-44.
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             STARTC = ENDC
             ENDC = NumeroRighe
         Else
@@ -289,7 +291,7 @@ Partial Public Class zVisualFattura
         Next
 
 
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
 
             IVA1 = 0
             IVA2 = 0
@@ -661,19 +663,40 @@ Partial Public Class zVisualFattura
         End If
 
 
-        ' Closed only on this normal path.
+        ' Closed here on the normal path; the handler at n also closes it.
         If objConnection.State = ConnectionState.Open Then
             Call objConnection.Close()
         End If
+        fontstampante.Dispose()
+        fontstampante2.Dispose()
+        fontstampante3.Dispose()
+        fontstampante4.Dispose()
+        fontstampante5.Dispose()
+        fontstampante6.Dispose()
         Exit Sub
 
 n:
+        If RDS IsNot Nothing AndAlso Not RDS.IsClosed Then RDS.Close()
+        If xRd IsNot Nothing AndAlso Not xRd.IsClosed Then xRd.Close()
+        If objConnection.State = ConnectionState.Open Then
+            Call objConnection.Close()
+        End If
         ' Err.Number is non-zero only when control arrived through On Error GoTo n.
         If Err.Number <> 0 Then
             Call MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
 
             File.AppendAllText(Application.StartupPath & "\Error.log", DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
+            STARTC = 0
+            ENDC = 0
+            NumPagParziale = 1
+            RIGHEfatte = 0
         End If
+        fontstampante.Dispose()
+        fontstampante2.Dispose()
+        fontstampante3.Dispose()
+        fontstampante4.Dispose()
+        fontstampante5.Dispose()
+        fontstampante6.Dispose()
 
     End Sub
 
