@@ -76,6 +76,9 @@ Partial Public Class zVisualFatturaR
         End If
         Exit Sub
 errore:
+        If reader1 IsNot Nothing Then reader1.Close()
+        If reader2 IsNot Nothing Then reader2.Close()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
         If Err.Number <> 0 Then
             MsgBox("Unexpected error" + Err.Number.ToString + " in Form " + Me.Name.ToString + ControlChars.CrLf + "Contattare il Fornitore del Software per segnalare l'errore.")
             ' The log date is day/month/year with hour:minute, without zero padding.
@@ -143,6 +146,10 @@ errore:
         End If
         Exit Sub
 errore:
+        If READER IsNot Nothing Then READER.Close()
+        If READERCONTATORE IsNot Nothing Then READERCONTATORE.Close()
+        If READERTIPOINT IsNot Nothing Then READERTIPOINT.Close()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
         If Err.Number <> 0 Then
             MsgBox("Unexpected error" + Err.Number.ToString + " in Form " + Me.Name.ToString + ControlChars.CrLf + "Contattare il Fornitore del Software per segnalare l'errore.")
             System.IO.File.AppendAllText((Application.StartupPath + "\Error.log"), Date.Now.Day.ToString + "/" + Date.Now.Month.ToString + "/" + Date.Now.Year.ToString + " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " + CStr(Err.Number) + " Line:" + CStr(Err.Erl) + " in Form " + Me.Name.ToString + " - Descrizione Tecnica: " + Err.Description + ControlChars.NewLine)
