@@ -90,6 +90,9 @@ Partial Public Class zVisualFatturaR
 ' The normal path also runs into this label; Err.Number is 0 then, so nothing is shown or logged.
 ErrorHandler:
         If Not Err.Number = 0 Then
+            If Not objConnection.State = ConnectionState.Closed Then
+                objConnection.Close()
+            End If
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             File.AppendAllText(Application.StartupPath & "\Error.log", (Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf))
         Else
@@ -135,6 +138,9 @@ ErrorHandler:
 
 ErrorHandler:
         If Not Err.Number = 0 Then
+            If Not objConnection.State = ConnectionState.Closed Then
+                objConnection.Close()
+            End If
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             File.AppendAllText(Application.StartupPath & "\Error.log", (Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf))
         Else
@@ -286,9 +292,7 @@ ErrorHandler:
         On Error Resume Next
 
         Dim intValPresente As Double = CType(TextBox14.Text, Double)
-        Dim intvalNum As Double = CType(TextBox12.Text, Double)
-        ' This test compares TextBox14 with TextBox12 alone, not multiplied by TextBox10. With 10
-        ' and 3 as above, 25 passes the text-box handlers but fails here.
+        Dim intvalNum As Double = CType(TextBox12.Text, Double) * CType(TextBox10.Text, Double)
         If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And Not intValPresente > intvalNum Then
             Button5.Enabled = True
         Else
@@ -300,7 +304,7 @@ ErrorHandler:
         On Error Resume Next
 
         Dim intValPresente As Double = CType(TextBox14.Text, Double)
-        Dim intvalNum As Double = CType(TextBox12.Text, Double)
+        Dim intvalNum As Double = CType(TextBox12.Text, Double) * CType(TextBox10.Text, Double)
         If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And Not intValPresente > intvalNum Then
             Button5.Enabled = True
         Else
