@@ -209,9 +209,14 @@ ErrorHandler:
     End Sub
     ''' <summary>
     ''' Stops at the first row with rate "0", setting ARTIVA = 1 and showing the extra fields.
-    ''' ARTIVA ends as 0 only if no row has that rate. On an empty grid nothing is changed.
+    ''' ARTIVA ends as 0 only if no row has that rate. On an empty grid ARTIVA is reset to 0 and
+    ''' ComboBox6 enabled.
     ''' </summary>
     Private Sub controlloartiva()
+        If DataGridView1.RowCount = 0 Then
+            ARTIVA = 0
+            ComboBox6.Enabled = True
+        End If
         For i As Integer = 0 To DataGridView1.RowCount - 1
             If DataGridView1.Rows(i).Cells(6).Value = "0" Then
                 ARTIVA = 1
@@ -309,6 +314,8 @@ ErrorHandler:
         Exit Sub
 ErrorHandler:
         ' Error handling routine.
+        If reader IsNot Nothing AndAlso Not reader.IsClosed Then reader.Close()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
         Dim numerroreX, numerore As Integer
         numerroreX = Err.Number
         MsgBox("Unexpected error" & numerroreX.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
