@@ -215,7 +215,7 @@ Partial Public Class zRevOrdinazione
                 DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(8).Value = MyValue1
             Else
                 Double.TryParse(TextBox12.Text, Prezzo)
-                Prezzo = Math.Round(Prezzo, 3, MidpointRounding.AwayFromZero).ToString & RitornoFunzione
+                Prezzo = Math.Round(Prezzo, 3, MidpointRounding.AwayFromZero)
                 ' Here the discount is taken per unit before multiplying by quantity. For example,
                 ' price 10, rate 22, discount 0, quantity 2 gives (10 + 2,2) * 2 = 24,40.
                 DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(8).Value = Math.Round(Math.Round(Prezzo + DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(9).Value * (DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(6).Value / 100) - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value, 2, MidpointRounding.AwayFromZero) * DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(1).Value, 2, MidpointRounding.AwayFromZero)
