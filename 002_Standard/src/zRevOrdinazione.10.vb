@@ -73,6 +73,9 @@ Partial Public Class zRevOrdinazione
         Exit Sub
 Direr:
         If Err.Number <> 0 Then
+            If Lettore2 IsNot Nothing AndAlso Not Lettore2.IsClosed Then Lettore2.Close()
+            If Lettore IsNot Nothing AndAlso Not Lettore.IsClosed Then Lettore.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             ' The error is appended to Error.log in the startup folder. Err.Erl reports a line
             ' only where lines are numbered.
