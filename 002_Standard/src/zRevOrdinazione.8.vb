@@ -424,11 +424,11 @@ Errore:
         End If
         ' If there is no IvaOrdinazioni row, Read finds nothing and reading a column throws, so
         ' the FIVA1..FIVA4 defaults are shown instead.
+        Dim objReader1 As MySqlDataReader = Nothing
         Try
             Dim comando As String
 
             Dim objCommand1 As MySqlCommand
-            Dim objReader1 As MySqlDataReader
 
 
             comando = "SELECT iva1,iva2,iva3,iva4 FROM IvaOrdinazioni WHERE IDfattura=" & IDF & ""
@@ -445,6 +445,7 @@ Errore:
             riempiiva(objReader1(0), objReader1(1), objReader1(2), objReader1(3))
             objReader1.Close()
         Catch ex As Exception
+            If objReader1 IsNot Nothing AndAlso Not objReader1.IsClosed Then objReader1.Close()
             DataGridView2.Rows(0).Cells(1).Value = FIVA1 & "%"
             DataGridView2.Rows(1).Cells(1).Value = FIVA2 & "%"
             DataGridView2.Rows(2).Cells(1).Value = FIVA3 & "%"
