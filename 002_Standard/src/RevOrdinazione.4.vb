@@ -267,7 +267,7 @@ L0:
     Private Sub ComboBox2_SelectedIndexChanged(sender As Object, e As System.EventArgs) Handles ComboBox2.SelectedIndexChanged
         On Error Resume Next
         Dim importo As Double = CDbl(TextBox14.Text)
-        Dim totale As Double = CDbl(TextBox12.Text)
+        Dim totale As Double = CDbl(TextBox12.Text) * 1 * CDbl(TextBox10.Text)
         If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And Not (importo > totale) Then
             Button5.Enabled = True
         Else
@@ -278,7 +278,7 @@ L0:
     Private Sub ComboBox3_SelectedIndexChanged(sender As Object, e As System.EventArgs) Handles ComboBox3.SelectedIndexChanged
         On Error Resume Next
         Dim importo As Double = CDbl(TextBox14.Text)
-        Dim totale As Double = CDbl(TextBox12.Text)
+        Dim totale As Double = CDbl(TextBox12.Text) * 1 * CDbl(TextBox10.Text)
         If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And Not (importo > totale) Then
             Button5.Enabled = True
         Else
