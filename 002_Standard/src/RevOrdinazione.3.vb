@@ -55,7 +55,9 @@ Partial Public Class RevOrdinazione
         ' An empty table makes this read fail and jumps to Errore1.
         PartIVAC = ReadR(10)
         If System.IO.File.Exists(PartIVAC) = True Then
-            e.Graphics.DrawImage(Bitmap.FromFile(PartIVAC), 40, 10, 200, 100)
+            Dim ImgLogo As Image = Bitmap.FromFile(PartIVAC)
+            e.Graphics.DrawImage(ImgLogo, 40, 10, 200, 100)
+            ImgLogo.Dispose()
             PartIVAC = ReadR(1).ToString
             e.Graphics.DrawString(PartIVAC, pfNext, Brushes.Black, 40, 111)
             PartIVAC = ReadR(2).ToString + "   N° " + ReadR(3).ToString
@@ -436,10 +438,10 @@ Partial Public Class RevOrdinazione
             e.Graphics.DrawString(TotImponibile & PartIVAC, pf2, Brushes.Black, 90 - Int(StringgioneImp.ToString.Length) * 5 + x1, 807)
 
             ' The document total is the taxable amount minus discounts plus the three extra
-            ' charges in TextBox15-17. The "* 1" forces numeric conversion. An empty or
-            ' non-numeric box raises a conversion error, which jumps to Errore1 before any totals
-            ' after this point are drawn.
-            TotaleDoc = CDbl(TotImponibile - TOTTOT + CDbl(TextBox15.Text * 1) + CDbl(TextBox16.Text * 1) + CDbl(TextBox17.Text * 1))
+            ' charges in TextBox15-17. The "* 1" forces numeric conversion. An empty box counts
+            ' as 0; a non-numeric box raises a conversion error, which jumps to Errore1 before any
+            ' totals after this point are drawn.
+            TotaleDoc = CDbl(TotImponibile - TOTTOT + If(TextBox15.Text = "", 0, CDbl(TextBox15.Text * 1)) + If(TextBox16.Text = "", 0, CDbl(TextBox16.Text * 1)) + If(TextBox17.Text = "", 0, CDbl(TextBox17.Text * 1)))
             StringgioneTotDoc = TotaleDoc.ToString.Substring(0, TotaleDoc.ToString.IndexOf(",") + 2)
 
             If UBound(Split(TotaleDoc, ",")) = 1 Then
@@ -576,7 +578,19 @@ Errore1:
             ' Appends one line per error to Error.log in the application folder, with the date as
             ' day/month/year, the time, the error number, the line and the description.
             System.IO.File.AppendAllText(System.Windows.Forms.Application.StartupPath + "\Error.log", Now.Day.ToString + "/" + Now.Month.ToString + "/" + Now.Year.ToString + " Ora:" & Now.Hour & ":" & Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " + Me.Name.ToString + " - Descrizione Tecnica: " & Err.Description + vbCrLf)
+            If Not ReadR Is Nothing AndAlso Not ReadR.IsClosed Then ReadR.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
+            STARTC = 0
+            ENDC = 0
+            NumPagParziale = 1
+            RIGHEfatte = 0
         End If
+        pf1.Dispose()
+        pf2.Dispose()
+        pf2bold.Dispose()
+        pf22.Dispose()
+        pf1titolo.Dispose()
+        pfNext.Dispose()
 
     End Sub
 
