@@ -217,10 +217,15 @@ UsageError:
 
     ''' <summary>
     ''' Stops at the first row whose rate is "0" and shows the VAT-free controls. Without such a
-    ''' row, the settings from the last row's check remain. With no rows, nothing changes.
+    ''' row, the settings from the last row's check remain. With no rows, ARTIVA is reset to 0 and
+    ''' ComboBox6 enabled.
     ''' </summary>
     Private Sub controlloartiva()
         Dim i As Integer
+        If DataGridView1.RowCount = 0 Then
+            ARTIVA = 0
+            ComboBox6.Enabled = True
+        End If
         For i = 0 To DataGridView1.RowCount - 1
             If DataGridView1.Rows(i).Cells(6).Value = "0" Then
                 ARTIVA = 1
