@@ -593,7 +593,7 @@ Public Class Documenti
 
     ' The form opened by the menu item just pressed, with the first document of the shop's first
     ' year and month picked in its lists (anno, mese, numero), as the user picks them.
-    Private Shared Function Carica(ByVal nome As String) As Form
+    Friend Shared Function Carica(ByVal nome As String) As Form
         Dim documento As Form = Modulo(nome)
         Scegli(documento, "ComboBox1", 0)
         Scegli(documento, "ComboBox9", 0)
