@@ -22,6 +22,7 @@ Partial Public Class zVisualDDT
         Dim objCommand4 As MySqlCommand
         Dim objCommand5 As MySqlCommand
         Dim insert As MySqlCommand
+        Dim tr As MySqlTransaction
         Dim sqlstring As String
         objConnection.Open()
         objCommand.Connection = objConnection
@@ -41,12 +42,12 @@ Partial Public Class zVisualDDT
         Dim idfattura As Integer = objReader5.Item(0)
         objReader5.Close()
 
-        sqlstring = "UPDATE DDT SET (Numero=@numero,Giorno=@giorno,Mese=@mese,Anno=@anno,Pagamento=@pagamento,ST=@st,SIN=@sin,SIM=@sim) WHERE ID=@id"
+        sqlstring = "UPDATE DDT SET Numero=@numero,Giorno=@giorno,Mese=@mese,Anno=@anno,Pagamento=@pagamento,ST=@st,SIN=@sin,SIM=@sim WHERE ID=@id"
         insert = New MySqlCommand(sqlstring, objConnection)
         insert.Parameters.AddWithValue("@numero", ComboBox7.Text)
         insert.Parameters.AddWithValue("@giorno", GIORNO)
         insert.Parameters.AddWithValue("@mese", ComboBox9.Text)
-        insert.Parameters.AddWithValue("@anno", ComboBox9.Text)
+        insert.Parameters.AddWithValue("@anno", ComboBox1.Text)
         insert.Parameters.AddWithValue("@pagamento", ComboBox4.Text)
         insert.Parameters.AddWithValue("@st", TextBox15.Text)
         insert.Parameters.AddWithValue("@sin", TextBox16.Text)
@@ -71,7 +72,7 @@ Partial Public Class zVisualDDT
         Dim DRegAz As String = objReader1.Item(9).ToString()
         Dim DlogoAz As String = objReader1.Item(10).ToString()
         objReader1.Close()
-        sqlstring = "UPDATE IntestazioneDDT SET (Nome=@nome,Via=@via,N=@n,CAP=@cap,Citta=@citta,Stato=@stato,Piva=@piva,CF=@cf,Reg=@reg,Logo=@logo) WHERE Fattura=@fattura"
+        sqlstring = "UPDATE IntestazioneDDT SET Nome=@nome,Via=@via,N=@n,CAP=@cap,Citta=@citta,Stato=@stato,Piva=@piva,CF=@cf,Reg=@reg,Logo=@logo WHERE Fattura=@fattura"
         objCommand2 = New MySqlCommand(sqlstring, objConnection)
         objCommand2.Parameters.AddWithValue("@nome", DnomeAz)
         objCommand2.Parameters.AddWithValue("@via", DviaAz)
@@ -92,9 +93,11 @@ Partial Public Class zVisualDDT
         Dim objReadere As MySqlDataReader
         objReadere = objCommand.ExecuteReader
         objReadere.Read()
+        Dim countCliente As Integer = objReadere.Item(0)
+        objReadere.Close()
         ' Only exactly one matching supplier row takes the database copy. Zero rows fall through
         ' to the on-screen values below.
-        If objReadere.Item(0) = 1 Then
+        If countCliente = 1 Then
             sqlstring = "SELECT * FROM Fornitori WHERE ID=" & CLIENTE(ComboBox8.SelectedIndex) & ""
             objCommand1 = New MySqlCommand(sqlstring, objConnection)
             objReader1 = objCommand1.ExecuteReader
@@ -119,7 +122,7 @@ Partial Public Class zVisualDDT
             Else
                 Intestazione = "CN"
             End If
-            sqlstring = "UPDATE ClienteDDT SET (Nome=@nome,Via=@via,N=@n,CAP=@cap,Città=@citta,Piva=@piva,CF=@cf,Stato=@stato,Prov=@prov,Intestazione=@intestazione)  WHERE Fattura=@fattura"
+            sqlstring = "UPDATE ClienteDDT SET Nome=@nome,Via=@via,N=@n,CAP=@cap,Città=@citta,Piva=@piva,CF=@cf,Stato=@stato,Prov=@prov,Intestazione=@intestazione  WHERE Fattura=@fattura"
             objCommand3 = New MySqlCommand(sqlstring, objConnection)
             objCommand3.Parameters.AddWithValue("@nome", Dnome)
             objCommand3.Parameters.AddWithValue("@via", Dvia)
@@ -143,7 +146,7 @@ Partial Public Class zVisualDDT
             Else
                 Intestazione = "CN"
             End If
-            sqlstring = "UPDATE ClienteDDT SET (Nome=@nome,Via=@via,N=@n,CAP=@cap,Città=@citta,Piva=@piva,CF=@cf,Stato=@stato,Prov=@prov,Intestazione=@intestazione) WHERE Fattura=@fattura"
+            sqlstring = "UPDATE ClienteDDT SET Nome=@nome,Via=@via,N=@n,CAP=@cap,Città=@citta,Piva=@piva,CF=@cf,Stato=@stato,Prov=@prov,Intestazione=@intestazione WHERE Fattura=@fattura"
             objCommand4 = New MySqlCommand(sqlstring, objConnection)
             objCommand4.Parameters.AddWithValue("@nome", ComboBox1.Text)
             objCommand4.Parameters.AddWithValue("@via", TextBox8.Text)
@@ -158,17 +161,19 @@ Partial Public Class zVisualDDT
             objCommand4.Parameters.AddWithValue("@fattura", idfattura)
             Dim objadapter4 As MySqlDataAdapter = objCommand4.ExecuteScalar()
         End If
-        ' All lines are deleted and then re-inserted one by one, with no transaction. If an insert
-        ' fails, the note keeps only the rows written before it.
+        ' All lines are deleted and then re-inserted one by one inside a transaction. If an insert
+        ' fails, the transaction is rolled back and the note keeps its previous rows.
+        tr = objConnection.BeginTransaction()
         sqlstring = "DELETE FROM ContenutoDDT WHERE Fattura=" & idfattura & ""
-        insert = New MySqlCommand(sqlstring, objConnection)
+        insert = New MySqlCommand(sqlstring, objConnection, tr)
         Dim objAdpterp As MySqlDataAdapter = insert.ExecuteScalar()
         Dim i As Integer
-        ' Kg is declared outside the loop and starts at 0. A row whose Sconto matches none of the
-        ' four values keeps the previous row's Kg.
+        ' Kg is declared outside the loop and reset to 0 for each row. A row whose Sconto matches
+        ' none of the four values gets 0.
         Dim Kg As Double
 
         For i = 0 To Me.DataGridView1.RowCount - 1
+            Kg = 0
             Dim Descrizione As String = DataGridView1.Rows(i).Cells(3).Value
             Dim Un As String = DataGridView1.Rows(i).Cells(0).Value
             Dim Prezzo As String = DataGridView1.Rows(i).Cells(1).Value
@@ -191,7 +196,7 @@ Partial Public Class zVisualDDT
                 Kg = 0
             End If
             sqlstring = "INSERT INTO ContenutoDDT (Fattura,Descrizione,Un,Quantità,PrezzoUni,AliquotaIVA,Sconto) VALUES (@fattura,@descrizione,@un,@quantita,@prezzouni,@aliquotaiva,@sconto)"
-            objCommand2 = New MySqlCommand(sqlstring, objConnection)
+            objCommand2 = New MySqlCommand(sqlstring, objConnection, tr)
             objCommand2.Parameters.AddWithValue("@fattura", idfattura)
             objCommand2.Parameters.AddWithValue("@descrizione", Descrizione)
             objCommand2.Parameters.AddWithValue("@un", Un)
@@ -201,6 +206,8 @@ Partial Public Class zVisualDDT
             objCommand2.Parameters.AddWithValue("@sconto", NsCau)
             objadapter2 = objCommand2.ExecuteScalar()
         Next i
+        tr.Commit()
+        tr = Nothing
         ' Reopens the connection if it is closed, so the log insert always has one.
         If objConnection.State = ConnectionState.Closed Then objConnection.Open()
         Dim Op As String = Principale.TextBox6.Text
@@ -217,14 +224,14 @@ Partial Public Class zVisualDDT
         Dim oadt As MySqlDataAdapter = ocmd.ExecuteScalar()
         If objConnection.State = ConnectionState.Open Then objConnection.Close()
 
-        objReadere.Close()
-
         If objConnection.State = ConnectionState.Open Then
             objConnection.Close()
         End If
 ' The normal path also reaches this label. Err.Number is then 0, so nothing is shown or logged.
 Err_Form:
         If Err.Number Then
+            If Not tr Is Nothing Then tr.Rollback()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString() & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim Path As String = Application.StartupPath & "\Error.log"
             ' Appends one line per error to Error.log beside the executable. The date and time are
@@ -297,13 +304,13 @@ Err_Form:
         Dim count As Integer
         Dim sqlstring As String
 
-        ' Opens only if closed. An error jumps past the close below and leaves the connection
-        ' open, and this check tolerates that.
+        ' Opens only if closed. An error jumps past the close below, and the handler then closes
+        ' the connection.
         If objConnection.State = ConnectionState.Closed Then objConnection.Open()
 
         objCommand1.Connection = objConnection
         ' The count is read first so the loop below reads exactly that many rows.
-        sqlstring = "SELECT count(*) FROM (SELECT DISTINCT Mese FROM DDT WHERE Anno=@anno)"
+        sqlstring = "SELECT count(*) FROM (SELECT DISTINCT Mese FROM DDT WHERE Anno=@anno) AS t"
         objCommand2 = New MySqlCommand(sqlstring, objConnection)
         objCommand2.Parameters.AddWithValue("@anno", ComboBox1.Text)
         objReader2 = objCommand2.ExecuteReader()
@@ -314,7 +321,7 @@ Err_Form:
         ComboBox9.Items.Clear()
         ' Any nonzero count counts as True.
         If count Then
-            sqlstring = "SELECT Mese FROM (SELECT DISTINCT Mese FROM DDT WHERE Anno=@anno)"
+            sqlstring = "SELECT Mese FROM (SELECT DISTINCT Mese FROM DDT WHERE Anno=@anno) AS t"
             objCommand2 = New MySqlCommand(sqlstring, objConnection)
             objCommand2.Parameters.AddWithValue("@anno", ComboBox1.Text)
             objReader2 = objCommand2.ExecuteReader()
@@ -338,6 +345,7 @@ Err_Form:
         End If
 Err_Form:
         If Err.Number Then
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString() & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim Path As String = Application.StartupPath & "\Error.log"
             System.IO.File.AppendAllText(Path, DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
