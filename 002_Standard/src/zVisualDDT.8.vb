@@ -42,8 +42,10 @@ Partial Public Class zVisualDDT
         myreader1bis = myConnectionCommand1bis.ExecuteReader()
         myreader1bis.Read()
         numerorighe = myreader1bis(0)
-        DataGridView1.Rows.Add(numerorighe)
         myreader1bis.Close()
+        If numerorighe > 0 Then
+            DataGridView1.Rows.Add(numerorighe)
+        End If
 
         Stringa = "SELECT * FROM ContenutoDDT WHERE Fattura=" & fatt & ""
         Dim myConnectionCommand1 As New MySqlCommand(Stringa, objConnection)
@@ -182,6 +184,9 @@ ERRORE:
             Dim FILE_NAME As String = Application.StartupPath & "\Error.log"
             Dim stringError As String = Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbNewLine
             File.AppendAllText(FILE_NAME, stringError)
+            If objConnection.State = ConnectionState.Open Then
+                objConnection.Close()
+            End If
         Else
 
         End If
@@ -243,6 +248,9 @@ ERRORE:
             Dim FILE_NAME As String = Application.StartupPath & "\Error.log"
             Dim stringError As String = Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbNewLine
             File.AppendAllText(FILE_NAME, stringError)
+            If objConnection.State = ConnectionState.Open Then
+                objConnection.Close()
+            End If
         Else
 
         End If
