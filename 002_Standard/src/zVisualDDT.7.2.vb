@@ -301,6 +301,9 @@ Partial Public Class zVisualDDT
         ' Keeps the normal path from falling into myerror.
         Exit Sub
 myerror:
+        If objConnection.State = ConnectionState.Open Then
+            objConnection.Close()
+        End If
 
         If Err.Number <> 0 Then
 
@@ -368,10 +371,9 @@ myerror:
 
         rigafatt = CInt(rs2.Item(0))
 
-        ' Rows.Add with a count needs at least 1, so a delivery note with no lines raises here and
-        ' jumps to myerror before the summary grids get their rows. Row indexes below start at 0,
-        ' so all three grids are expected to be empty on entry.
-        DataGridView1.Rows.Add(rigafatt)
+        ' Rows.Add with a count needs at least 1, so a delivery note with no lines adds none. Row
+        ' indexes below start at 0, so all three grids are expected to be empty on entry.
+        If rigafatt > 0 Then DataGridView1.Rows.Add(rigafatt)
         ' One row per VAT rate: 0 for exempt or zero, 1 for 4%, 2 for 10%, 3 for 20%.
         DataGridView2.Rows.Add(4)
         DataGridView3.Rows.Add(1)
@@ -467,8 +469,8 @@ myerror:
 
 
                 ' Here the unit price plus VAT minus the discount is rounded first and then
-                ' multiplied by the quantity. Example: price 10, VAT 20, discount 0.50, qty 2
-                ' gives 11.50 × 2 = 23.00.
+                ' multiplied by the quantity. Example: price 10, VAT 20, no discount, qty 2
+                ' gives 12.00 × 2 = 24.00.
                 DataGridView1.Rows(contatore).Cells(8).Value = Math.Round((DataGridView1.Rows(contatore).Cells(4).Value + (DataGridView1.Rows(contatore).Cells(4).Value * (percIva / 100)) - DataGridView1.Rows(contatore).Cells(7).Value), 2, MidpointRounding.AwayFromZero) * DataGridView1.Rows(contatore).Cells(1).Value
             End If
 
@@ -531,6 +533,9 @@ myerror:
 
         Exit Sub
 myerror:
+        If objConnection.State = ConnectionState.Open Then
+            objConnection.Close()
+        End If
 
         If Err.Number <> 0 Then
 
