@@ -352,6 +352,9 @@ errorhandler:
         End If
 errorhandler:
         If Err.Number <> 0 Then
+            If objConnection.State = ConnectionState.Open Then
+                objConnection.Close()
+            End If
             MsgBox("Unexpected error" + Err.Number.ToString() + " in Form " & Me.Name.ToString() & _
            vbNewLine + "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim fileERR As String = Application.StartupPath() & "\Error.log"
