@@ -323,9 +323,12 @@ ErrHandler:
         thisReaderFatture = objCmdFatture.ExecuteReader
         thisReaderFatture.Read()
         contarigheproforma = thisReaderFatture.Item(0)
-        ' Rows.Add(n) adds n rows at once. With zero line items it throws, so ErrHandler runs.
-        DataGridView1.Rows.Add(contarigheproforma)                             'gestione datagrid campo Qta
         thisReaderFatture.Close()
+        ' Rows.Add(n) adds n rows at once and throws for zero, so a note with no line items adds
+        ' none.
+        If contarigheproforma > 0 Then
+            DataGridView1.Rows.Add(contarigheproforma)                             'gestione datagrid campo Qta
+        End If
 
         str = "SELECT * FROM ContenutoDDT WHERE Fattura=" & NumProforma & ""
         objCmdFatture = New OleDbCommand(str, objConnection)
