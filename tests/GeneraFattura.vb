@@ -92,7 +92,7 @@ Public Class GeneraFattura
     ' The program logged in, switched to MariaDB where remoto, dati put in the storage in use, then
     ' the form nome (its z twin where remoto) opened from the menu item voce and prova run on it; the
     ' program closed, with nothing written in its Error.log.
-    Private Shared Sub Lavoro(ByVal remoto As Boolean, ByVal dati As String, ByVal voce As String, ByVal nome As String, ByVal prova As Action(Of Form, List(Of String)))
+    Friend Shared Sub Lavoro(ByVal remoto As Boolean, ByVal dati As String, ByVal voce As String, ByVal nome As String, ByVal prova As Action(Of Form, List(Of String)))
         Dim messaggi As New List(Of String)
         Dim principale As Form = Accedi(messaggi, DialogResult.No)
         Try
@@ -110,7 +110,7 @@ Public Class GeneraFattura
     ' The list (DataGridView4) shows the one document, number 1 of this year, with destinatario in
     ' its last column, Cliente; a click on it, then another, shows the document with its righe rows
     ' and four VAT rows.
-    Private Shared Sub Mostra(ByVal lista As Form, ByVal destinatario As String, ByVal righe As Integer)
+    Friend Shared Sub Mostra(ByVal lista As Form, ByVal destinatario As String, ByVal righe As Integer)
         Dim griglia As DataGridView = Casella(lista, "DataGridView4")
         Assert.AreEqual(1, griglia.RowCount)
         Assert.AreEqual(Now.Year & "|1|" & destinatario, String.Join("|", griglia.Rows(0).Cells(0).Value, griglia.Rows(0).Cells(3).Value, griglia.Rows(0).Cells(griglia.ColumnCount - 1).Value))
