@@ -26,6 +26,7 @@ Partial Public Class VisualDDT
         Dim STAMPA3 As Font
         Dim STAMPA4 As Font
         Dim STAMPADatiCliente1 As Font
+        Dim logo As Image = Nothing
         'STAMPARE!!!!!****************************************************
         STAMPA = New Font("Arial", 8)
         STAMPATotaleSmall = New Font("Arial", 10)
@@ -62,7 +63,8 @@ Partial Public Class VisualDDT
         ' With a logo, the header shrinks to 7-point text in 10-unit steps below the 200x100
         ' image. Without one, it uses 11-point bold from y 20 in 25-unit steps.
         If System.IO.File.Exists(sapPATH) Then
-            e.Graphics.DrawImage(Image.FromFile(sapPATH), 40, 10, 200, 100)
+            logo = Image.FromFile(sapPATH)
+            e.Graphics.DrawImage(logo, 40, 10, 200, 100)
 
             'Nome + cognome
             deststr = objReader(1).ToString
@@ -475,12 +477,27 @@ Partial Public Class VisualDDT
 ' real error shows the message and adds a line to Error.log in the startup folder.
 Errore:
         If Err.Number <> 0 Then
+            STARTC = 0
+            ENDC = 0
+            NumPagParziale = 1
+            NumeroRighe = DataGridView1.Rows.Count
+            NumPagine = Int(1 + (DataGridView1.Rows.Count / 20 - 0.01))
+            RIGHEfatte = 0
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim erroreLog As String = Application.StartupPath & "\Error.log"
             File.AppendAllText(erroreLog, DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
         Else
 
         End If
+        If logo IsNot Nothing Then
+            logo.Dispose()
+        End If
+        STAMPA.Dispose()
+        STAMPATotaleSmall.Dispose()
+        STAMPA2.Dispose()
+        STAMPA3.Dispose()
+        STAMPA4.Dispose()
+        STAMPADatiCliente1.Dispose()
 
     End Sub
 
