@@ -10,8 +10,9 @@ Partial Public Class VisualDDT
         On Error GoTo errorhandler
 
 
-        ' The row is added before any cell is filled, so an error in a later step leaves a partly
-        ' filled last row in the grid.
+        ' The discount is read before the row is added, so an empty or non-numeric discount adds
+        ' no row.
+        Dim sconto As Double = 1 * TextBox14.Text
         DataGridView1.Rows.Add(1)
         Dim via As Object
         ' Exactly one comma keeps the price text as typed; otherwise ",00" is appended, so "25" is
@@ -43,10 +44,8 @@ Partial Public Class VisualDDT
             via = ",00"
         End If
 
-        ' The multiplication binds before the concatenation, so the text is converted to a number
-        ' first and then ",00" may be appended; empty or non-numeric text raises an error handled
-        ' below.
-        DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value = 1 * TextBox14.Text & via
+        ' The discount read above as a number, then ",00" may be appended.
+        DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value = sconto & via
         DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(5).Value = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(1).Value * DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(4).Value
         ' The discount in cell 7 is subtracted as an amount, not a percentage, before VAT is
         ' applied.
