@@ -312,8 +312,10 @@ errHandler:
         End If
         ' Keep this order, because aggiornatotali adds up the last grid row and would count the
         ' previous line if it ran first.
+        ' A line that inserisciriga refuses adds no row and no totals.
+        Dim righe As Integer = DataGridView1.Rows.Count
         inserisciriga()
-        aggiornatotali()
+        If DataGridView1.Rows.Count > righe Then aggiornatotali()
     End Sub
 
     Private Sub aggiornatotali()
