@@ -196,6 +196,7 @@ Partial Public Class VisualDDT
 
             UNITA = UNITA.Replace("'", "''")
 
+            IVA = 0
             If Acconto = "4" Then
                 IVA = 0.04
             End If
@@ -236,6 +237,7 @@ Partial Public Class VisualDDT
 
 errore:
         If Err.Number <> 0 Then
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbNewLine & "Contattare il Fornitore del Software per segnalare l'errore.")
             File.AppendAllText(Application.StartupPath & "\Error.log", (Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbNewLine))
         Else
