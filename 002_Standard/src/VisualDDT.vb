@@ -87,6 +87,7 @@ Partial Public Class VisualDDT
         Exit Sub
 Errore:
         If Err.Number <> 0 Then
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" + Err.Number.ToString + " in Form " & Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             ' Day, month, hour and minute are written without zero padding, so 9:05 is logged as
             ' "9:5". Erl is non-zero only when source lines carry numeric labels.
@@ -153,7 +154,7 @@ Errore:
             ' This reads exactly the number of rows counted by the first query. If the two queries
             ' differ, rows are skipped or Read runs past the end.
             For i As Integer = 0 To numanni - 1
-                Reader.Read()
+                If Not Reader.Read() Then Exit For
                 ' ComboBox10 is not cleared here, so each call appends to the items already
                 ' present.
                 ComboBox10.Items.Add(Reader(0).ToString)
@@ -161,7 +162,7 @@ Errore:
             Reader.Close()
             ' With ORDER BY ANNO DESC, index 0 is the most recent year. With no years, the
             ' selection is left untouched.
-            ComboBox10.SelectedIndex = 0
+            If ComboBox10.Items.Count > 0 Then ComboBox10.SelectedIndex = 0
         End If
         ' This closes the shared connection only when it is open, so every caller finds it closed
         ' afterwards.
@@ -198,7 +199,7 @@ Errore:
             Command = New OleDbCommand(sql, objConnection)
             Reader = Command.ExecuteReader
             For i As Integer = 0 To numanni - 1
-                Reader.Read()
+                If Not Reader.Read() Then Exit For
                 ComboBox1.Items.Add(Reader(0))
             Next
             Reader.Close()
@@ -215,6 +216,7 @@ Errore:
         Exit Sub
 Errore:
         If Err.Number <> 0 Then
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" + Err.Number.ToString + " in Form " & Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             File.AppendAllText(Application.StartupPath & "\Error.log", Date.Now.Day.ToString + "/" + Date.Now.Month.ToString + "/" + Date.Now.Year.ToString + " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
         Else
@@ -241,7 +243,7 @@ Errore:
             Command = New OleDbCommand(sql, objConnection)
             Reader = Command.ExecuteReader
             For i As Integer = 0 To nummateriale - 1
-                Reader.Read()
+                If Not Reader.Read() Then Exit For
                 ComboBox5.Items.Add(Reader(0))
             Next
             Reader.Close()
@@ -250,6 +252,7 @@ Errore:
         Exit Sub
 Errore:
         If Err.Number <> 0 Then
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" + Err.Number.ToString + " in Form " & Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             File.AppendAllText(Application.StartupPath & "\Error.log", Date.Now.Day.ToString + "/" + Date.Now.Month.ToString + "/" + Date.Now.Year.ToString + " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
         Else
