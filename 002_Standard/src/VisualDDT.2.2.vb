@@ -289,7 +289,7 @@ sbagliatoproprio:
 
         ' Fields are read by position from SELECT *, so adding, removing or reordering columns in
         ' Fornitori silently shifts every box below.
-        str = "SELECT * FROM Fornitori WHERE ID=" & CLIENTE(ComboBox1.SelectedIndex) & ""
+        str = "SELECT * FROM Fornitori WHERE ID=" & CLIENTE(ComboBox8.SelectedIndex) & ""
         commandX = New OleDbCommand(str, objConnection)
         readerX = commandX.ExecuteReader()
         readerX.Read()
@@ -303,7 +303,7 @@ sbagliatoproprio:
         TextBox18.Text = readerX.Item(11).ToString  'CF
         TextBox8.Text = readerX.Item(17).ToString   'comune
         TextBox9.Text = readerX.Item(4).ToString     'cod interno
-        TextBox6.Text = CLIENTE(ComboBox1.SelectedIndex)
+        TextBox6.Text = CLIENTE(ComboBox8.SelectedIndex)
         TextBox22.Text = readerX.Item(31).ToString     ''telefono
         readerX.Close()
         str = "SELECT ID FROM DDT WHERE (Numero=? AND Anno=?)"
