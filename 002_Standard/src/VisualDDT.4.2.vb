@@ -11,8 +11,9 @@ Partial Public Class VisualDDT
 
         On Error GoTo errorhandlerY
 
-        ' The row is added before any conversion, so an error later leaves it in the grid with
-        ' only the cells filled so far.
+        ' The discount is read before the row is added, so an empty or non-numeric discount adds
+        ' no row.
+        Dim sconto As Double = 1 * TextBox14.Text
         DataGridView1.Rows.Add(1)
 
         Dim accisa
@@ -44,9 +45,8 @@ Partial Public Class VisualDDT
             accisa = ",00"
         End If
 
-        ' Multiplying by 1 runs the excise text through numeric conversion, so non-numeric input
-        ' raises an error here.
-        DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value = 1 * TextBox14.Text & accisa
+        ' The discount read above as a number, then ",00" may be appended.
+        DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value = sconto & accisa
 
         ' The cells hold comma-decimal strings, and the late-bound product depends on the current
         ' culture reading "," as the decimal separator. For example, quantity 3 and price "2,50"
