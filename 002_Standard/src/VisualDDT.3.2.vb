@@ -219,9 +219,10 @@ fine:
             Button6.Enabled = False
         End If
         ' Order matters: aggiornatotali reads the last grid row, which inserisciriga has just
-        ' added.
+        ' added. A line that inserisciriga refuses adds no row and no totals.
+        Dim righe As Integer = DataGridView1.Rows.Count
         inserisciriga()
-        aggiornatotali()
+        If DataGridView1.Rows.Count > righe Then aggiornatotali()
     End Sub
     Private Sub aggiornatotali()
         On Error GoTo fine
