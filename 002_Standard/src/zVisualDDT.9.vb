@@ -23,9 +23,9 @@ Partial Public Class zVisualDDT
         zInsFattura.TextBox9.Text = TextBox9.Text
         zInsFattura.TextBox22.Text = TextBox22.Text
         Dim num As Integer = DataGridView1.RowCount
-        ' Rows.Add(count) throws when count is below 1, so an empty delivery-note grid stops here.
-        ' Otherwise the loop below finds rows 0 to num-1 in place.
-        zInsFattura.DataGridView1.Rows.Add(num) 'Add riga in Vendite
+        ' Rows.Add(count) throws when count is below 1, so an empty delivery-note grid adds no
+        ' rows. Otherwise the loop below finds rows 0 to num-1 in place.
+        If num > 0 Then zInsFattura.DataGridView1.Rows.Add(num) 'Add riga in Vendite
 
         Dim IvaPoint As Integer 'Index delle righe IVA
         Dim IvaPercent As Integer 'Valore delle IVA
