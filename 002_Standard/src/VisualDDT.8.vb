@@ -286,7 +286,7 @@ Err_:
         InsFattura.TextBox22.Text = TextBox22.Text
 
         Dim righeaggiunte As Integer = DataGridView1.RowCount
-        InsFattura.DataGridView1.Rows.Add(righeaggiunte)
+        If righeaggiunte > 0 Then InsFattura.DataGridView1.Rows.Add(righeaggiunte)
 
 
         ' Cells 0 to 8 are copied as they are. Cell 9 repeats source cell 4.
