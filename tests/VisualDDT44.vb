@@ -6,7 +6,8 @@ Imports NUnit.Framework
 Public Class VisualDDT44
 
     ' DDT 1 of this year for Bianchi Mario whose lines were all removed, clicked twice in the list:
-    ' the form shows it with no rows, its four VAT rows and the total row, and no error message.
+    ' the form shows it with no rows, its four VAT rows and the total row, and no error message;
+    ' Genera Fattura then opens the invoice form for Bianchi, with no rows.
     <Test>
     Public Sub ListaDDTSenzaRighe()
         SenzaRighe(False)
@@ -22,6 +23,10 @@ Public Class VisualDDT44
                              Sub(lista, messaggi)
                                  GeneraFattura.Mostra(lista, "Bianchi Mario", 0)
                                  Assert.AreEqual(0, messaggi.Count, String.Join(" / ", messaggi))
+                                 Clic(lista, "Button2")
+                                 Dim fattura As Form = Modulo(If(remoto, "zInsFattura", "InsFattura"))
+                                 Assert.AreEqual("Bianchi|0", Casella(fattura, "TextBox19").Text & "|" & CType(Casella(fattura, "DataGridView1"), DataGridView).RowCount)
+                                 Assert.AreEqual(1, messaggi.Count, String.Join(" / ", messaggi))
                              End Sub)
     End Sub
 
@@ -49,8 +54,10 @@ Public Class VisualDDT44
         End Try
     End Sub
 
-    ' DDT 1 of this year to the supplier Lenti Srl (Bianchi Mario), with no lines.
-    Private Shared ReadOnly Ddt As String = "INSERT INTO DDT (Numero,Giorno,Mese,Anno,Pagamento,ST,SIN,SIM,ARTIVA,nota01) VALUES (1,10,3," & Now.Year & ",'Contanti','0,00','0,00','0,00','','Riparazione');" &
+    ' DDT 1 of this year to the supplier Lenti Srl (Bianchi Mario), with no lines, and the shop's
+    ' invoice data.
+    Private Shared ReadOnly Ddt As String = "INSERT INTO DatiFatture (ID,Nome,Via,N,CAP,Citta,Stato,Piva,CF,Reg,Logo) VALUES (0,'Ottica Prova','Via Roma','1','00100','Roma','Italia','01234567890','','','');" &
+        "INSERT INTO DDT (Numero,Giorno,Mese,Anno,Pagamento,ST,SIN,SIM,ARTIVA,nota01) VALUES (1,10,3," & Now.Year & ",'Contanti','0,00','0,00','0,00','','Riparazione');" &
         "INSERT INTO IntestazioneDDT (Fattura,Nome,Via,N,CAP,Citta,Stato,Piva,CF,Reg,Logo) VALUES (1,'Ottica Prova','Via Roma','1','00100','Roma','Italia','01234567890','','','');" &
         "INSERT INTO ClienteDDT (Fattura,RagSociale,Cognome,Nome,Via,N,CAP,Città,Piva,CF,Stato,Provincia,Intestazione) VALUES (1,'Lenti Srl','Bianchi','Mario','','','','Roma','','','','','CN');"
 
