@@ -58,7 +58,9 @@ Partial Public Class zVisualFattura
         ' Column 10 holds the logo path. With a logo, the letterhead goes below it in 7 pt bold.
         ' Without one, it starts at the top in 11 pt bold.
         If File.Exists(Logopass) = True Then
-            e.Graphics.DrawImage(Image.FromFile(Logopass), 40, 10, 200, 100)
+            Dim LogoImg As Image = Image.FromFile(Logopass)
+            e.Graphics.DrawImage(LogoImg, 40, 10, 200, 100)
+            LogoImg.Dispose()
             'Dittaoriga
             Query = dr_Header.Item(1).ToString
             e.Graphics.DrawString(Query, Font3, Brushes.Black, 40, 111)
@@ -149,8 +151,8 @@ Partial Public Class zVisualFattura
             End If
             e.Graphics.DrawString(Query, Font1, Brushes.Black, 210, 175)
         Else
-            If ComboBox10.Text <> " " Then
-                Query = ComboBox7.Text & "/" & ComboBox1.Text & "/" & ComboBox10.Text
+            If ComboBox11.Text <> " " Then
+                Query = ComboBox7.Text & "/" & ComboBox1.Text & "/" & ComboBox11.Text
             Else
                 Query = ComboBox7.Text & "/" & ComboBox1.Text
             End If
@@ -193,7 +195,7 @@ Partial Public Class zVisualFattura
         End If
 
         'Caricamento RIGHE'
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             STARTC = ENDC
             ENDC = NumeroRighe
         Else
@@ -311,7 +313,7 @@ Partial Public Class zVisualFattura
         Next
 
         ' Only the last page gets the VAT breakdown, the totals and the reset of the page fields.
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
 
             'Caricamento TOTALI'
             Dim IIva_M As Double = 0
@@ -690,9 +692,23 @@ ERR_openSELECT_HEADER:
             ' Appends one line per error to Error.log in the program folder, with day/month/year,
             ' hour:minute, the error number, Erl and the description.
             File.AppendAllText(Application.StartupPath + "\Error.log", DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
+            ' The connection is closed, which closes any reader left open on it, and the page
+            ' fields are put back so the next print starts at the first page.
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
+            STARTC = 0
+            ENDC = 0
+            NumPagParziale = 1
+            RIGHEfatte = 0
+            RigaI = 0
         Else
 
         End If
+        Font9.Dispose()
+        Font10.Dispose()
+        FontGr.Dispose()
+        Font1.Dispose()
+        Font2.Dispose()
+        Font3.Dispose()
 
     End Sub
 
