@@ -18,8 +18,9 @@ Partial Public Class zVisualFattura
 
     ''' <summary>
     ''' Rewrites an existing invoice found by number and year, in this order: header, seller data,
-    ''' customer data, line items, then the log entry. On any error the rest is skipped, and
-    ''' statements already run stay in the database because nothing here rolls them back.
+    ''' customer data, line items, then the log entry. On any error the rest is skipped; the
+    ''' statements run before the line items stay in the database, the line item changes are
+    ''' rolled back.
     ''' </summary>
     Private Sub emettifattura()
         'Routine che emette la Nuova versione della fattura a causa di modifiche dei parametri
@@ -47,6 +48,7 @@ Partial Public Class zVisualFattura
 
         Dim comando1 As MySqlCommand
         Dim leggifattura As MySqlDataAdapter
+        Dim trans As MySqlTransaction = Nothing
         Mysql = "SELECT ID FROM Fatture WHERE Numero=@numero AND Anno=@anno"
         comando = New MySqlCommand(Mysql, objConnection)
         comando.Parameters.AddWithValue("@numero", ComboBox7.Text)
@@ -58,7 +60,7 @@ Partial Public Class zVisualFattura
         NumFat = leggi.Item(0)
         leggi.Close()
 
-        Mysql = "UPDATE Fatture SET (Numero=@numero,Giorno=@giorno,Mese=@mese,Anno=@anno,Pagamento=@pagamento,ST=@st,SIN=@sin,SIM=@sim) WHERE ID=" & NumFat & ""
+        Mysql = "UPDATE Fatture SET Numero=@numero,Giorno=@giorno,Mese=@mese,Anno=@anno,Pagamento=@pagamento,ST=@st,SIN=@sin,SIM=@sim WHERE ID=" & NumFat & ""
         comando = New MySqlCommand(Mysql, objConnection)
         comando.Parameters.AddWithValue("@numero", ComboBox7.Text)
         ' The day comes from the form-level GIORNO, while the month and year come from the combos.
@@ -91,7 +93,7 @@ Partial Public Class zVisualFattura
         leggi.Close()
 
         'aggiorno i dati
-        Mysql = "UPDATE IntestazioneFattura SET (Nome=@nome,Via=@via,N=@n,CAP=@cap,Citta=@citta,Stato=@stato,Piva=@piva,CF=@cf,Reg=@reg,Logo=@logo) WHERE Fattura=" & NumFat & ""
+        Mysql = "UPDATE IntestazioneFattura SET Nome=@nome,Via=@via,N=@n,CAP=@cap,Citta=@citta,Stato=@stato,Piva=@piva,CF=@cf,Reg=@reg,Logo=@logo WHERE Fattura=" & NumFat & ""
         comando = New MySqlCommand(Mysql, objConnection)
         comando.Parameters.AddWithValue("@nome", dati1)
         comando.Parameters.AddWithValue("@via", dati12)
@@ -110,7 +112,9 @@ Partial Public Class zVisualFattura
         comando = New MySqlCommand(Mysql, objConnection)
         leggiconta = comando.ExecuteReader
         leggiconta.Read()
-        If leggiconta.Item(0) = 1 Then
+        Dim conta As Integer = leggiconta.Item(0)
+        leggiconta.Close()
+        If conta = 1 Then
             Mysql = "SELECT * FROM Anagrafica WHERE ID=" & CLIENTE(ComboBox8.SelectedIndex) & ""
             comando = New MySqlCommand(Mysql, objConnection)
             leggi = comando.ExecuteReader
@@ -137,7 +141,7 @@ Partial Public Class zVisualFattura
                 Intes = "CN"
             End If
 
-            Mysql = "UPDATE ClienteFattura SET (Nome=@nome,Via=@via,N=@n,CAP=@cap,Città=@citta,Piva=@piva,CF=@cf,Stato=@stato,Prov=@prov,Intestazione=@intes)  WHERE Fattura=" & NumFat & ""
+            Mysql = "UPDATE ClienteFattura SET Nome=@nome,Via=@via,N=@n,CAP=@cap,Città=@citta,Piva=@piva,CF=@cf,Stato=@stato,Prov=@prov,Intestazione=@intes  WHERE Fattura=" & NumFat & ""
             comando = New MySqlCommand(Mysql, objConnection)
             comando.Parameters.AddWithValue("@nome", dati1)
             comando.Parameters.AddWithValue("@via", dati12)
@@ -161,7 +165,7 @@ Partial Public Class zVisualFattura
             Else
                 Intes = "CN"
             End If
-            Mysql = "UPDATE ClienteFattura SET (Nome=@nome,Via=@via,N=@n,CAP=@cap,Città=@citta,Piva=@piva,CF=@cf,Stato=@stato,Prov=@prov,Intestazione=@intes) WHERE Fattura=" & NumFat & ""
+            Mysql = "UPDATE ClienteFattura SET Nome=@nome,Via=@via,N=@n,CAP=@cap,Città=@citta,Piva=@piva,CF=@cf,Stato=@stato,Prov=@prov,Intestazione=@intes WHERE Fattura=" & NumFat & ""
             comando = New MySqlCommand(Mysql, objConnection)
             comando.Parameters.AddWithValue("@nome", ComboBox1.Text)
             comando.Parameters.AddWithValue("@via", TextBox8.Text)
@@ -177,9 +181,11 @@ Partial Public Class zVisualFattura
         End If
 
         ' All line items are deleted, then reinserted from the grid, so the grid becomes the only
-        ' source of lines. If an insert fails, the invoice keeps only the rows written before it.
+        ' source of lines. If an insert fails, the delete and the inserts already run are rolled back.
+        trans = objConnection.BeginTransaction()
         Mysql = "DELETE FROM ContenutoFattura WHERE Fattura=" & NumFat & ""
         comando = New MySqlCommand(Mysql, objConnection)
+        comando.Transaction = trans
         leggifattura = comando.ExecuteScalar
 
         For i As Integer = 0 To DataGridView1.RowCount - 1
@@ -211,16 +217,19 @@ Partial Public Class zVisualFattura
 
             Mysql = "INSERT INTO ContenutoFattura (Fattura,Descrizione,Un,Quantità,PrezzoUni,AliquotaIVA,Sconto) VALUES (" & NumFat & ",@descrizione,@un,@quantita,@prezzouni,@aliquotaiva,@sconto)"
             comando = New MySqlCommand(Mysql, objConnection)
+            comando.Transaction = trans
             comando.Parameters.AddWithValue("@descrizione", j)
             comando.Parameters.AddWithValue("@un", k)
             comando.Parameters.AddWithValue("@quantita", z)
             comando.Parameters.AddWithValue("@prezzouni", x)
-            ' CStr uses the current culture, so under Italian settings a rate of 0.1 is sent as
-            ' "0,1", not "0.1".
-            comando.Parameters.AddWithValue("@aliquotaiva", CStr(dati))
+            ' The rate is passed as a Double, so the current culture does not change how it is
+            ' sent.
+            comando.Parameters.AddWithValue("@aliquotaiva", dati)
             comando.Parameters.AddWithValue("@sconto", d)
             leggifattura = comando.ExecuteScalar
         Next
+        trans.Commit()
+        trans = Nothing
 
         If objConnection.State = ConnectionState.Closed Then
             objConnection.Open()
@@ -246,8 +255,6 @@ Partial Public Class zVisualFattura
             objConnection.Close()
         End If
 
-        leggiconta.Close()
-
         If objConnection.State = ConnectionState.Open Then
             objConnection.Close()
         End If
@@ -255,6 +262,12 @@ Partial Public Class zVisualFattura
 ' This point is also reached after a normal run. Err.Number is then 0, so nothing is shown or
 ' logged.
 error_:
+        If Not trans Is Nothing Then
+            trans.Rollback()
+        End If
+        If objConnection.State = ConnectionState.Open Then
+            objConnection.Close()
+        End If
 
         If Err.Number <> 0 Then
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
@@ -345,7 +358,7 @@ error_:
         objCommand.Connection = objConnection
 
         ' Months are filtered only by year and numbering series (ComboBox11), not by customer.
-        Mysql = "SELECT count(*) FROM (SELECT DISTINCT Mese FROM Fatture WHERE Anno=@anno AND Numerazione =@numerazione)"
+        Mysql = "SELECT count(*) FROM (SELECT DISTINCT Mese FROM Fatture WHERE Anno=@anno AND Numerazione =@numerazione) AS mesi"
         comando = New MySqlCommand(Mysql, objConnection)
         comando.Parameters.AddWithValue("@anno", ComboBox1.Text)
         comando.Parameters.AddWithValue("@numerazione", ComboBox11.Text)
@@ -358,7 +371,7 @@ error_:
         ComboBox9.Items.Clear()
         If Not Mese = 0 Then
             'seleziono i mesi su cui ci sono state attività per il cliente selezionato nell'anno selezionato
-            Mysql = "SELECT Mese FROM (SELECT DISTINCT Mese FROM Fatture WHERE Anno=@anno AND Numerazione =@numerazione)"
+            Mysql = "SELECT Mese FROM (SELECT DISTINCT Mese FROM Fatture WHERE Anno=@anno AND Numerazione =@numerazione) AS mesi"
             comando = New MySqlCommand(Mysql, objConnection)
             comando.Parameters.AddWithValue("@anno", ComboBox1.Text)
             comando.Parameters.AddWithValue("@numerazione", ComboBox11.Text)
