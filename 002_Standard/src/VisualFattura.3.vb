@@ -261,9 +261,8 @@ errHandler:
     Private Sub ComboBox2_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox2.SelectedIndexChanged
         On Error Resume Next
         Dim totaleriga As Double = TextBox14.Text
-        Dim prezzounita As Double = TextBox12.Text
-        ' This handler compares the line total with the unit price alone, not with price times
-        ' quantity.
+        Dim prezzounita As Double = TextBox12.Text * 1 * TextBox10.Text
+        ' As in the text handlers, the line total is compared with price times quantity.
         If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And totaleriga <= prezzounita Then
             Button5.Enabled = True
         Else
@@ -273,7 +272,7 @@ errHandler:
     Private Sub ComboBox3_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox3.SelectedIndexChanged
         On Error Resume Next
         Dim totaleriga As Double = TextBox14.Text
-        Dim prezzounita As Double = TextBox12.Text
+        Dim prezzounita As Double = TextBox12.Text * 1 * TextBox10.Text
         If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And totaleriga <= prezzounita Then
             Button5.Enabled = True
         Else
