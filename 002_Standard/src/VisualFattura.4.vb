@@ -14,10 +14,12 @@ Partial Public Class VisualFattura
     ''' write targets the row at Rows.Count - 1, taken to be the row just added.
     ''' </summary>
     Private Sub inserisciriga()
-        ' On any error the row stays in the grid with only the cells written so far.
+        ' On any error the row added here is removed again, so no half-filled row stays.
         On Error GoTo ErrorHandler
+        Dim rigaAggiunta As Boolean = False
 
         DataGridView1.Rows.Add(1)
+        rigaAggiunta = True
 
         Dim suffisso
 
@@ -72,6 +74,7 @@ ErrorHandler:
         ' The normal path also falls through to this label, so only a nonzero error number means a
         ' failure.
         If Err.Number <> 0 Then
+            If rigaAggiunta Then DataGridView1.Rows.RemoveAt(DataGridView1.Rows.Count - 1)
             Dim scrivolog As String
             MsgBox("Unexpected error" & Err.Number.ToString + " in Form " + Me.Name.ToString & vbCrLf + "Contattare il Fornitore del Software per segnalare l'errore.")
             scrivolog = Application.StartupPath + "\Error.log"
