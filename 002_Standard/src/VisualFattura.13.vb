@@ -96,8 +96,8 @@ Partial Public Class VisualFattura
             DecOK = ",00"
         End If
 
-        ' Empty or non-numeric TextBox14 fails here and jumps to the handler, but the row added
-        ' above stays in the grid.
+        ' Empty or non-numeric TextBox14 fails here and jumps to the handler, which removes the
+        ' row added above.
         Importomerce = 1 * TextBox14.Text
         DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value = Importomerce & DecOK
         DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(5).Value = (DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(1).Value * DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(4).Value) 'TOT Lordo
@@ -113,6 +113,7 @@ errore:
             Dim LogError As String = Application.StartupPath & "\Error.log"
             Dim ErrMsg As String = DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf
             File.AppendAllText(LogError, ErrMsg)
+            DataGridView1.Rows.RemoveAt(DataGridView1.Rows.Count - 1)
         End If
     End Sub
     Private Sub cancellariga()
