@@ -39,7 +39,7 @@ Partial Public Class VisualFattura
 
         Dim updatecliente As String
 
-        updatecliente = "UPDATE Fatture SET (Numero=?,Giorno=?,Mese=?,Anno=?,Pagamento=?,ST=?,SIN=?,SIM=?) WHERE ID=?"
+        updatecliente = "UPDATE Fatture SET Numero=?,Giorno=?,Mese=?,Anno=?,Pagamento=?,ST=?,SIN=?,SIM=? WHERE ID=?"
         Dim command3 As New OleDbCommand(updatecliente, objConnection)
         ' OLE DB binds the ? placeholders by position and ignores the names given here, so
         ' parameters must be added in the same order as the fields in the SQL text.
@@ -79,7 +79,7 @@ Partial Public Class VisualFattura
 
         ' Issuer data is written into the invoice's own header row as values, so later changes
         ' to DatiFatture do not reach this invoice unless it is edited again.
-        updatecliente = "UPDATE IntestazioneFattura SET (Nome=?,Via=?,N=?,CAP=?,Citta=?,Stato=?,Piva=?,CF=?,Reg=?,Logo=?) WHERE Fattura=?"
+        updatecliente = "UPDATE IntestazioneFattura SET Nome=?,Via=?,N=?,CAP=?,Citta=?,Stato=?,Piva=?,CF=?,Reg=?,Logo=? WHERE Fattura=?"
         Dim command4 As New OleDbCommand(updatecliente, objConnection)
         command4.Parameters.AddWithValue("@Nome", NOMEsTRINGAm)
         command4.Parameters.AddWithValue("@Via", COGNOMEsTRINGAm)
@@ -135,7 +135,7 @@ Partial Public Class VisualFattura
                 intes = "CN"
             End If
 
-            updatecliente = "UPDATE ClienteFattura SET (Nome=?,Via=?,N=?,CAP=?,Città=?,Piva=?,CF=?,Stato=?,Prov=?,Intestazione=?)  WHERE Fattura=?"
+            updatecliente = "UPDATE ClienteFattura SET Nome=?,Via=?,N=?,CAP=?,Città=?,Piva=?,CF=?,Stato=?,Prov=?,Intestazione=?  WHERE Fattura=?"
             Dim command5 As New OleDbCommand(updatecliente, objConnection)
             command5.Parameters.AddWithValue("@Nome", NOMEsTRINGA)
             command5.Parameters.AddWithValue("@Via", COGNOMEsTRINGA)
@@ -164,7 +164,7 @@ Partial Public Class VisualFattura
                 intes = "CN"
             End If
 
-            updatecliente = "UPDATE ClienteFattura SET (Nome=?,Via=?,N=?,CAP=?,Città=?,Piva=?,CF=?,Stato=?,Prov=?,Intestazione=?) WHERE Fattura=?"
+            updatecliente = "UPDATE ClienteFattura SET Nome=?,Via=?,N=?,CAP=?,Città=?,Piva=?,CF=?,Stato=?,Prov=?,Intestazione=? WHERE Fattura=?"
             Dim command5 As New OleDbCommand(updatecliente, objConnection)
             command5.Parameters.AddWithValue("@Nome", ComboBox1.Text)
             command5.Parameters.AddWithValue("@Via", TextBox8.Text)
