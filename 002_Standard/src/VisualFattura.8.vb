@@ -53,6 +53,9 @@ Partial Public Class VisualFattura
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim filePath As String = Application.StartupPath & "\Error.log"
             IO.File.AppendAllText(filePath, DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute() & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
+        Finally
+            ' Closing the connection also closes a reader left open by an error.
+            If cn.State <> ConnectionState.Closed Then cn.Close()
         End Try
     End Sub
 
