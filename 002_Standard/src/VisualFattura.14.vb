@@ -34,7 +34,11 @@ Partial Public Class VisualFattura
             Dim carattere As Font = If(conLogo, font7b, font11b)
             Dim y As Integer = If(conLogo, 111, 20)
             Dim passo As Integer = If(conLogo, 10, 25)
-            If conLogo Then e.Graphics.DrawImage(Image.FromFile(intestazione(10).ToString), 40, 10, 200, 100)
+            If conLogo Then
+                Dim logo As Image = Image.FromFile(intestazione(10).ToString)
+                e.Graphics.DrawImage(logo, 40, 10, 200, 100)
+                logo.Dispose()
+            End If
             For Each riga As String In {intestazione(1).ToString, intestazione(2).ToString & "   N° " & intestazione(3).ToString,
                                         "CAP " & intestazione(4).ToString & " - " & intestazione(5).ToString & " - " & intestazione(6).ToString,
                                         "Piva " & intestazione(7).ToString & " - CF " & intestazione(8).ToString,
@@ -78,6 +82,9 @@ Partial Public Class VisualFattura
         If NumPagParziale < pagine Then
             NumPagParziale = NumPagParziale + 1
             e.HasMorePages = True
+            font10.Dispose()
+            font11b.Dispose()
+            font7b.Dispose()
             Exit Sub
         End If
 
@@ -112,12 +119,18 @@ Partial Public Class VisualFattura
         End If
         e.HasMorePages = False
         NumPagParziale = 1
+        font10.Dispose()
+        font11b.Dispose()
+        font7b.Dispose()
         Exit Sub
 
 Errore:
         MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
         File.AppendAllText(Application.StartupPath & "\Error.log", Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
         NumPagParziale = 1
+        font10.Dispose()
+        font11b.Dispose()
+        font7b.Dispose()
     End Sub
 
 End Class
