@@ -25,13 +25,23 @@ Public Class VisualFattura44
     End Sub
 
     ' The print of an invoice of 2025 of the blank series numbers it 1/2025, with no separator after
-    ' the year.
+    ' the year: in the plain layout and in the Plus module's (which wraps long descriptions).
     <Test>
     Public Sub zVisualFatturaStampaIlNumeroSenzaNumerazione()
+        NumeroSenzaNumerazione(False)
+    End Sub
+
+    <Test>
+    Public Sub zVisualFatturaPlusStampaIlNumeroSenzaNumerazione()
+        NumeroSenzaNumerazione(True)
+    End Sub
+
+    Private Sub NumeroSenzaNumerazione(ByVal plus As Boolean)
         Dim pdf As String() = {}
         Dim messaggi As New List(Of String)
         Dim principale As Standard.Principale = Accedi(messaggi)
         Try
+            If plus Then Casella(principale, "TextBox7").Text = "SI"
             Dim form As Form = Apri(principale, messaggi, Fatture.UnaFattura)
             pdf = StampaPdf(Sub() Fatture.Clic(form, "Button7")) ' ANTEPRIMA, then its Stampa
             Assert.AreEqual(0, messaggi.Count, String.Join(" / ", messaggi))
