@@ -277,7 +277,7 @@ Partial Public Class zVisualFatturaR
 
                     'Stampiamo importo Iva 1 e relativa Aliquota-------------------------------
 
-                    ImportoDoc = TOTIVA1.ToString.Substring(0, TOTIVA1.ToString.IndexOf(",") + 2)
+                    ImportoDoc = TOTIVA1.ToString.Substring(0, If(TOTIVA1.ToString.IndexOf(",") < 0, TOTIVA1.ToString.Length, TOTIVA1.ToString.IndexOf(",") + 2))
                     ' ImportoDoc keeps the text up to one digit after the comma, and its length
                     ' drives the alignment. A whole number has no comma and gets ",00" instead.
                     If UBound(Split(TOTIVA1, ",")) = 1 Then
@@ -308,7 +308,7 @@ Partial Public Class zVisualFatturaR
                     e.Graphics.DrawString(ImportoNettoIva1 & ",00", Font7, Brushes.Black, 300 - (Int(ImportoNettoIva1.ToString.Length) * 5) + Cont, 873)
 
                     'Stampiamo importo Iva 2 e relativa Aliquota-------------------------------
-                    ImportoDoc = TOTIVA2.ToString.Substring(0, TOTIVA2.ToString.IndexOf(",") + 2)
+                    ImportoDoc = TOTIVA2.ToString.Substring(0, If(TOTIVA2.ToString.IndexOf(",") < 0, TOTIVA2.ToString.Length, TOTIVA2.ToString.IndexOf(",") + 2))
                     ' This step mirrors the rate 1 block, using the rate 2 sums and y = 895.
                     If UBound(Split(TOTIVA2, ",")) = 1 Then
                         If ImportoDoc.LastIndexOf(",") = (ImportoDoc.Length - 2) Then
@@ -333,7 +333,7 @@ Partial Public Class zVisualFatturaR
                     ' Rounding to cents uses AwayFromZero, so 0,125 becomes 0,13 and not the 0,12
                     ' of banker's rounding.
                     ImportoNettoIva2 = Math.Round(ImportoNettoIva2, 2, MidpointRounding.AwayFromZero)
-                    ImportoAS = ImportoNettoIva2.ToString.Substring(0, ImportoNettoIva2.ToString.IndexOf(",") + 2)
+                    ImportoAS = ImportoNettoIva2.ToString.Substring(0, If(ImportoNettoIva2.ToString.IndexOf(",") < 0, ImportoNettoIva2.ToString.Length, ImportoNettoIva2.ToString.IndexOf(",") + 2))
                     If UBound(Split(ImportoNettoIva2, ",")) = 1 Then
                         If ImportoAS.LastIndexOf(",") = (ImportoAS.Length - 2) Then
                             Cont = 10
@@ -351,7 +351,7 @@ Partial Public Class zVisualFatturaR
                     e.Graphics.DrawString(ImportoNettoIva2 & Docimporto, Font7, Brushes.Black, 300 - (Int(ImportoAS.ToString.Length) * 5) + Cont, 895)
 
                     'Stampiamo importo Iva 3 e relativa Aliquota-------------------------------
-                    ImportoDoc = TOTIVA3.ToString.Substring(0, TOTIVA3.ToString.IndexOf(",") + 2)
+                    ImportoDoc = TOTIVA3.ToString.Substring(0, If(TOTIVA3.ToString.IndexOf(",") < 0, TOTIVA3.ToString.Length, TOTIVA3.ToString.IndexOf(",") + 2))
                     If UBound(Split(TOTIVA3, ",")) = 1 Then
                         If ImportoDoc.LastIndexOf(",") = (ImportoDoc.Length - 2) Then
                             Cont = 10
@@ -373,7 +373,7 @@ Partial Public Class zVisualFatturaR
 
                     ImportoNettoIva3 = ((TOTIVA3 - T3) / 100) * FIVA3
                     ImportoNettoIva3 = Math.Round(ImportoNettoIva3, 2, MidpointRounding.AwayFromZero)
-                    ImportoAS = ImportoNettoIva3.ToString.Substring(0, ImportoNettoIva3.ToString.IndexOf(",") + 2)
+                    ImportoAS = ImportoNettoIva3.ToString.Substring(0, If(ImportoNettoIva3.ToString.IndexOf(",") < 0, ImportoNettoIva3.ToString.Length, ImportoNettoIva3.ToString.IndexOf(",") + 2))
                     If UBound(Split(ImportoNettoIva3, ",")) = 1 Then
                         If ImportoAS.LastIndexOf(",") = (ImportoAS.Length - 2) Then
                             Cont = 10
@@ -391,7 +391,7 @@ Partial Public Class zVisualFatturaR
                     e.Graphics.DrawString(ImportoNettoIva3 & Docimporto, Font7, Brushes.Black, 300 - (Int(ImportoAS.ToString.Length) * 5) + Cont, 917)
 
                     'Stampiamo importo Iva 4 e relativa Aliquota-------------------------------
-                    ImportoDoc = TOTIVA4.ToString.Substring(0, TOTIVA4.ToString.IndexOf(",") + 2)
+                    ImportoDoc = TOTIVA4.ToString.Substring(0, If(TOTIVA4.ToString.IndexOf(",") < 0, TOTIVA4.ToString.Length, TOTIVA4.ToString.IndexOf(",") + 2))
                     If UBound(Split(ImportoDoc, ",")) = 1 Then
                         If ImportoDoc.LastIndexOf(",") = (ImportoDoc.Length - 2) Then
                             Cont = 10
@@ -413,7 +413,7 @@ Partial Public Class zVisualFatturaR
 
                     ImportoNettoIva4 = ((TOTIVA4 - T4) / 100) * FIVA4
                     ImportoNettoIva4 = Math.Round(ImportoNettoIva4, 2, MidpointRounding.AwayFromZero)
-                    ImportoAS = ImportoNettoIva4.ToString.Substring(0, ImportoNettoIva4.ToString.IndexOf(",") + 2)
+                    ImportoAS = ImportoNettoIva4.ToString.Substring(0, If(ImportoNettoIva4.ToString.IndexOf(",") < 0, ImportoNettoIva4.ToString.Length, ImportoNettoIva4.ToString.IndexOf(",") + 2))
                     If UBound(Split(ImportoNettoIva4, ",")) = 1 Then
                         If ImportoAS.LastIndexOf(",") = (ImportoAS.Length - 2) Then
                             Cont = 10
@@ -435,7 +435,7 @@ Partial Public Class zVisualFatturaR
             '----Stampo totale Fattura IVA -----------------------
 
             TV = T1 + T2 + T3 + T4
-            TT = TV.ToString.Substring(0, TV.ToString.IndexOf(",") + 2)
+            TT = TV.ToString.Substring(0, If(TV.ToString.IndexOf(",") < 0, TV.ToString.Length, TV.ToString.IndexOf(",") + 2))
             If UBound(Split(TV, ",")) = 1 Then
                 If TT.LastIndexOf(",") = (TT.Length - 2) Then
                     Cont = 10
@@ -457,7 +457,7 @@ Partial Public Class zVisualFatturaR
             Dim TOTDOC
             TOTDOC = TOTIVA1 + TOTIVA2 + TOTIVA3 + TOTIVA4
             'Calcolo Netto------------------------------------------------------------
-            ImportoDoc = TOTDOC.ToString.Substring(0, TOTDOC.ToString.IndexOf(",") + 2)
+            ImportoDoc = TOTDOC.ToString.Substring(0, If(TOTDOC.ToString.IndexOf(",") < 0, TOTDOC.ToString.Length, TOTDOC.ToString.IndexOf(",") + 2))
             If UBound(Split(TOTDOC, ",")) = 1 Then
                 If ImportoDoc.LastIndexOf(",") = (ImportoDoc.Length - 2) Then
                     Cont = 10
@@ -477,7 +477,7 @@ Partial Public Class zVisualFatturaR
             ' empty or non-numeric box raises an error that jumps to Err_PrintDocument. For
             ' example, 500 - 20 + 5 + 0 + 0 = 485.
             Dim TOTALEDADOC As Double = TOTDOC - TV + CDbl(TextBox15.Text) * 1 + CDbl(TextBox16.Text) * 1 + CDbl(TextBox17.Text) * 1
-            DDOC = TOTALEDADOC.ToString.Substring(0, TOTALEDADOC.ToString.IndexOf(",") + 2)
+            DDOC = TOTALEDADOC.ToString.Substring(0, If(TOTALEDADOC.ToString.IndexOf(",") < 0, TOTALEDADOC.ToString.Length, TOTALEDADOC.ToString.IndexOf(",") + 2))
             If UBound(Split(TOTALEDADOC, ",")) = 1 Then
                 If TOTALEDADOC.ToString.LastIndexOf(",") = (TOTALEDADOC.ToString.Length - 2) Then
                     Cont = 10
@@ -498,7 +498,7 @@ Partial Public Class zVisualFatturaR
             Dim SIMVA As Double = ImportoNettoIva1 + ImportoNettoIva2 + ImportoNettoIva3 + ImportoNettoIva4
             ' The VAT total is the sum of the four rounded per-rate amounts, and its text up to
             ' the first decimal sets its alignment at 595.
-            Dim DIVA As String = SIMVA.ToString.Substring(0, SIMVA.ToString.IndexOf(",") + 2)
+            Dim DIVA As String = SIMVA.ToString.Substring(0, If(SIMVA.ToString.IndexOf(",") < 0, SIMVA.ToString.Length, SIMVA.ToString.IndexOf(",") + 2))
             If UBound(Split(SIMVA, ",")) = 1 Then
                 If DIVA.LastIndexOf(",") = (DIVA.Length - 2) Then
                     Cont = 10
@@ -615,8 +615,20 @@ Err_PrintDocument:
         If Err.Number <> 0 Then
             MsgBox("Unexpected error" + Err.Number.ToString + " in Form " + Me.Name.ToString + vbCr & vbLf + "Contattare il Fornitore del Software per segnalare l'errore.")
             System.IO.File.AppendAllText(Application.StartupPath & "\Error.log", DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCr & vbLf)
+            If DR2 IsNot Nothing AndAlso Not DR2.IsClosed Then DR2.Close()
+            If DR IsNot Nothing AndAlso Not DR.IsClosed Then DR.Close()
+            If objConnection.State = ConnectionState.Open Then
+                objConnection.Close()
+            End If
         Else
         End If
+
+        Font6.Dispose()
+        Font7.Dispose()
+        FontGrassetto.Dispose()
+        Font.Dispose()
+        FontTitolo.Dispose()
+        FontGrassettoStampati.Dispose()
 
     End Sub
 
