@@ -277,7 +277,7 @@ Partial Public Class VisualFatturaR
                     ' Decimal handling assumes a comma separator. Tmp keeps one digit after the
                     ' comma and is used only to measure width. With no comma, IndexOf returns -1
                     ' and Tmp is just the first character.
-                    Tmp = DiscVal.ToString.Substring(0, DiscVal.ToString.IndexOf(",") + 2)
+                    Tmp = DiscVal.ToString.Substring(0, If(DiscVal.ToString.IndexOf(",") < 0, DiscVal.ToString.Length, DiscVal.ToString.IndexOf(",") + 2))
 
                     If UBound(Split(DiscVal, ",")) = 1 Then
                         ' Because Tmp keeps one decimal digit, this first branch applies whenever
@@ -306,7 +306,7 @@ Partial Public Class VisualFatturaR
                     DiscPercVal = CDbl(("0,00"))
                     e.Graphics.DrawString(DiscPercVal & ",00", FontN, Brushes.Black, 300 - (Int(DiscPercVal.ToString.Length) * 5) + Appoggio, 873)
 
-                    DiscImporto = DiscVal1.ToString.Substring(0, DiscVal1.ToString.IndexOf(",") + 2)
+                    DiscImporto = DiscVal1.ToString.Substring(0, If(DiscVal1.ToString.IndexOf(",") < 0, DiscVal1.ToString.Length, DiscVal1.ToString.IndexOf(",") + 2))
 
                     If UBound(Split(DiscVal1, ",")) = 1 Then
                         If DiscVal1.ToString.LastIndexOf(",") = DiscVal1.ToString.Length - 2 Then
@@ -331,7 +331,7 @@ Partial Public Class VisualFatturaR
                     ' and 0,125 becomes 0,13.
                     DiscPercVal1 = (DiscVal1 - ScontoMerce1) / 100 * FIVA2
                     DiscPercVal1 = Math.Round(DiscPercVal1, 2, MidpointRounding.AwayFromZero)
-                    DiscPercImporto = DiscPercVal1.ToString.Substring(0, DiscPercVal1.ToString.IndexOf(",") + 2)
+                    DiscPercImporto = DiscPercVal1.ToString.Substring(0, If(DiscPercVal1.ToString.IndexOf(",") < 0, DiscPercVal1.ToString.Length, DiscPercVal1.ToString.IndexOf(",") + 2))
 
                     If UBound(Split(DiscPercVal1, ",")) = 1 Then
                         If DiscPercVal1.ToString.LastIndexOf(",") = DiscPercVal1.ToString.Length - 2 Then
@@ -349,7 +349,7 @@ Partial Public Class VisualFatturaR
                     End If
                     e.Graphics.DrawString(DiscPercVal1 & Tmp1, FontN, Brushes.Black, 300 - (Int(DiscPercImporto.ToString.Length) * 5) + Appoggio, 895)
 
-                    DiscImporto1 = DiscVal2.ToString.Substring(0, DiscVal2.ToString.IndexOf(",") + 2)
+                    DiscImporto1 = DiscVal2.ToString.Substring(0, If(DiscVal2.ToString.IndexOf(",") < 0, DiscVal2.ToString.Length, DiscVal2.ToString.IndexOf(",") + 2))
 
                     If UBound(Split(DiscVal2, ",")) = 1 Then
                         If DiscVal2.ToString.LastIndexOf(",") = DiscVal2.ToString.Length - 2 Then
@@ -371,7 +371,7 @@ Partial Public Class VisualFatturaR
 
                     DiscPercVal2 = (DiscVal2 - ScontoMerce2) / 100 * FIVA3
                     DiscPercVal2 = Math.Round(DiscPercVal2, 2, MidpointRounding.AwayFromZero)
-                    DiscPercImporto1 = DiscPercVal2.ToString.Substring(0, DiscPercVal2.ToString.IndexOf(",") + 2)
+                    DiscPercImporto1 = DiscPercVal2.ToString.Substring(0, If(DiscPercVal2.ToString.IndexOf(",") < 0, DiscPercVal2.ToString.Length, DiscPercVal2.ToString.IndexOf(",") + 2))
 
                     If UBound(Split(DiscPercVal2, ",")) = 1 Then
                         If DiscPercVal2.ToString.LastIndexOf(",") = DiscPercVal2.ToString.Length - 2 Then
@@ -389,7 +389,7 @@ Partial Public Class VisualFatturaR
                     End If
                     e.Graphics.DrawString(DiscPercVal2 & Tmp1, FontN, Brushes.Black, 300 - (Int(DiscPercImporto1.ToString.Length) * 5) + Appoggio, 917)
 
-                    DiscImporto2 = DiscVal3.ToString.Substring(0, DiscVal3.ToString.IndexOf(",") + 2)
+                    DiscImporto2 = DiscVal3.ToString.Substring(0, If(DiscVal3.ToString.IndexOf(",") < 0, DiscVal3.ToString.Length, DiscVal3.ToString.IndexOf(",") + 2))
 
                     If UBound(Split(DiscImporto2, ",")) = 1 Then
                         If DiscVal3.ToString.LastIndexOf(",") = DiscVal3.ToString.Length - 2 Then
@@ -411,7 +411,7 @@ Partial Public Class VisualFatturaR
                     DiscPercVal3 = (DiscVal3 - ScontoMerce3) / 100 * FIVA4
                     DiscPercVal3 = Math.Round(DiscPercVal3, 2, MidpointRounding.AwayFromZero)
 
-                    DiscPercImporto2 = DiscPercVal3.ToString.Substring(0, DiscPercVal3.ToString.IndexOf(",") + 2)
+                    DiscPercImporto2 = DiscPercVal3.ToString.Substring(0, If(DiscPercVal3.ToString.IndexOf(",") < 0, DiscPercVal3.ToString.Length, DiscPercVal3.ToString.IndexOf(",") + 2))
 
                     If UBound(Split(DiscPercVal3, ",")) = 1 Then
                         If DiscPercVal3.ToString.LastIndexOf(",") = DiscPercVal3.ToString.Length - 2 Then
@@ -437,7 +437,7 @@ Partial Public Class VisualFatturaR
 
             ' TotImponibile was reset just above to the sum of the four rate groups, so the
             ' running total from the loop is not what gets printed.
-            Stp = TotImponibile.ToString.Substring(0, TotImponibile.ToString.IndexOf(",") + 2)
+            Stp = TotImponibile.ToString.Substring(0, If(TotImponibile.ToString.IndexOf(",") < 0, TotImponibile.ToString.Length, TotImponibile.ToString.IndexOf(",") + 2))
 
             If UBound(Split(TotImponibile, ",")) = 1 Then
                 If TotImponibile.ToString.LastIndexOf(",") = TotImponibile.ToString.Length - 2 Then
@@ -459,7 +459,7 @@ Partial Public Class VisualFatturaR
 
             TotSenzasconto = DiscVal + DiscVal1 + DiscVal2 + DiscVal3
 
-            ScontoMerceStp = TotSenzasconto.ToString.Substring(0, TotSenzasconto.ToString.IndexOf(",") + 2)
+            ScontoMerceStp = TotSenzasconto.ToString.Substring(0, If(TotSenzasconto.ToString.IndexOf(",") < 0, TotSenzasconto.ToString.Length, TotSenzasconto.ToString.IndexOf(",") + 2))
 
             If UBound(Split(TotSenzasconto, ",")) = 1 Then
                 If TotSenzasconto.ToString.LastIndexOf(",") = TotSenzasconto.ToString.Length - 2 Then
@@ -481,7 +481,7 @@ Partial Public Class VisualFatturaR
 
             Differenza = TotSenzasconto - TotImponibile + (CDbl(TextBox15.Text) * 1) + (CDbl(TextBox16.Text) * 1) + (CDbl(TextBox17.Text) * 1)
 
-            ScontoMerceStp1 = Differenza.ToString.Substring(0, Differenza.ToString.IndexOf(",") + 2)
+            ScontoMerceStp1 = Differenza.ToString.Substring(0, If(Differenza.ToString.IndexOf(",") < 0, Differenza.ToString.Length, Differenza.ToString.IndexOf(",") + 2))
 
             If UBound(Split(Differenza, ",")) = 1 Then
                 If Differenza.ToString.LastIndexOf(",") = Differenza.ToString.Length - 2 Then
@@ -504,7 +504,7 @@ Partial Public Class VisualFatturaR
             '-------------------------
             TotIva = DiscPercVal + DiscPercVal1 + DiscPercVal2 + DiscPercVal3
 
-            StpCons = TotIva.ToString.Substring(0, TotIva.ToString.IndexOf(",") + 2)
+            StpCons = TotIva.ToString.Substring(0, If(TotIva.ToString.IndexOf(",") < 0, TotIva.ToString.Length, TotIva.ToString.IndexOf(",") + 2))
 
             If UBound(Split(TotIva, ",")) = 1 Then
                 If TotIva.ToString.LastIndexOf(",") = TotIva.ToString.Length - 2 Then
@@ -630,7 +630,15 @@ error1:
             ' Each error appends one line to Error.log in the program folder. Err.Erl is 0 because
             ' no statement carries a numeric line label.
             File.AppendAllText(SavePath, Date.Now.Day.ToString + "/" + Date.Now.Month.ToString + "/" + Date.Now.Year.ToString + " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
         End If
+
+        FontN1.Dispose()
+        FontN.Dispose()
+        FontG.Dispose()
+        FontN2.Dispose()
+        FontG2.Dispose()
+        FontGN.Dispose()
 
     End Sub
 
