@@ -78,6 +78,7 @@ Partial Public Class VisualFatturaR
         If objConnection.State = ConnectionState.Open Then objConnection.Close()
         Exit Sub
 ErrorHandler:
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
         ' Any failure shows a message and adds a line to Error.log in the startup folder. The list
         ' is left as far as it was filled.
         MsgBox("Unexpected error" _
@@ -116,6 +117,7 @@ ErrorHandler:
         If objConnection.State = ConnectionState.Open Then objConnection.Close()
         Exit Sub
 ErrorHandler:
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
         MsgBox("Unexpected error" _
                & Err.Number.ToString() & _
                " in Form " & Me.Name.ToString & _
@@ -253,7 +255,7 @@ ErrorHandler:
         On Error Resume Next
         Dim campoSP, cmpc1 As Double
         campoSP = TextBox14.Text
-        cmpc1 = TextBox12.Text
+        cmpc1 = TextBox12.Text * 1 * TextBox10.Text
         If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And Not campoSP > cmpc1 Then
             Button5.Enabled = True
         Else
@@ -265,7 +267,7 @@ ErrorHandler:
         On Error Resume Next
         Dim campoSP, cmpc1 As Double
         campoSP = TextBox14.Text
-        cmpc1 = TextBox12.Text
+        cmpc1 = TextBox12.Text * 1 * TextBox10.Text
         If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And Not campoSP > cmpc1 Then
             Button5.Enabled = True
         Else
