@@ -271,6 +271,11 @@ Partial Public Class Stampabusta
         End Try
         Exit Sub
     End Sub
+    Private Function Importo(ByVal Testo As String) As Double
+        Dim Valore As Double
+        If Double.TryParse(Testo, Valore) Then Return Valore
+        Return 0
+    End Function
     Private Sub salva()
         Dim Data As String = ""
         Dim Cmd As OleDbCommand
@@ -359,13 +364,12 @@ Partial Public Class Stampabusta
         Next
         da = Cmd.ExecuteScalar
         Try
-            ' If any payment box is empty or not numeric, the whole sum falls back to 0, and no
-            ' reminder is added.
-            acconto = TextBox6.Text * 1 + TextBox7.Text * 1 + TextBox8.Text * 1 + TextBox9.Text * 1 + TextBox10.Text * 1
+            ' A payment box that is empty or not numeric counts as 0 in the sum.
+            acconto = Importo(TextBox6.Text) + Importo(TextBox7.Text) + Importo(TextBox8.Text) + Importo(TextBox9.Text) + Importo(TextBox10.Text)
         Catch ex As Exception
             acconto = 0
         End Try
-        If acconto > TextBox11.Text * 1 Then
+        If acconto > Importo(TextBox11.Text) Then
             Dim ID, utente1, datar As String
             ' The largest ID is taken as the order just inserted. It is read right after the
             ' insert, on the same connection.
