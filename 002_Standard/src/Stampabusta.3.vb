@@ -78,7 +78,9 @@ Partial Public Class Stampabusta
             ' x=155 in the small font to leave room for the image. Otherwise it is printed bold at
             ' x=50.
             If System.IO.File.Exists(persLogo) Then
-                e.Graphics.DrawImage(Bitmap.FromFile(persLogo), 50, 35, 100, 50)
+                Dim Logo As Image = Bitmap.FromFile(persLogo)
+                e.Graphics.DrawImage(Logo, 50, 35, 100, 50)
+                Logo.Dispose()
 
                 rigastampa = dtr.Item(1).ToString
                 e.Graphics.DrawString(rigastampa, arialfont, Brushes.Black, 155, 35)
@@ -438,7 +440,7 @@ Partial Public Class Stampabusta
             If dl_DIDL <> "" And dl_DISL = "" Then
                 e.Graphics.DrawString("DI (V) DX:" & dl_DIDL & " ; SX:____", arialfontb, Brushes.Black, 260, 280)
             End If
-            If dl_DIDL = "" And schedaCliente.TextBox26.Text = "" Then
+            If dl_DIDL = "" And dl_DISL = "" Then
                 e.Graphics.DrawString("DI (V) DX:____ ; SX:____", arialfontb, Brushes.Black, 260, 280)
             End If
         Else
@@ -675,14 +677,14 @@ Partial Public Class Stampabusta
 
             sss = ""
             Dim totale As Double
-            ' CDbl and the Split(...,",") checks both depend on the current culture using a comma
+            ' The amounts and the Split(...,",") checks both depend on the current culture using a comma
             ' as the decimal separator.
-            totale = (CDbl(TextBox6.Text) * 1) + (CDbl(TextBox7.Text) * 1) + (CDbl(TextBox8.Text) * 1) + (CDbl(TextBox9.Text) * 1) + (CDbl(TextBox10.Text) * 1)
+            totale = Importo(TextBox6.Text) + Importo(TextBox7.Text) + Importo(TextBox8.Text) + Importo(TextBox9.Text) + Importo(TextBox10.Text)
 
             ' The Double is converted to text with the current culture before splitting, so it has
             ' a comma only if it has a fractional part.
             If UBound(Split(totale * 1, ",")) = 1 Then
-                If (totale * 1).ToString.Substring(0, (totale * 1).ToString.IndexOf(",") + 2).LastIndexOf(",") = (totale * 1).ToString.Substring(0, (totale * 1).ToString.IndexOf(",") + 2).Length - 2 Then
+                If (totale * 1).ToString.LastIndexOf(",") = (totale * 1).ToString.Length - 2 Then
                     sss = "0"
                 Else
                     If (totale * 1).ToString.Substring(0, (totale * 1).ToString.IndexOf(",") + 2).LastIndexOf(",") = (totale * 1).ToString.Substring(0, (totale * 1).ToString.IndexOf(",") + 2).Length - 1 Then
@@ -714,7 +716,7 @@ Partial Public Class Stampabusta
             ' Saldo is the total minus the deposit, e.g. 120,5 - 50 = 70,5. The subtraction is
             ' recomputed wherever it is used.
             If UBound(Split((totale - (CDbl(TextBox11.Text) * 1)), ",")) = 1 Then
-                If (totale - (CDbl(TextBox11.Text) * 1)).ToString.Substring(0, (totale - (CDbl(TextBox11.Text) * 1)).ToString.IndexOf(",") + 2).LastIndexOf(",") = (totale - (CDbl(TextBox11.Text) * 1)).ToString.Substring(0, (totale - (CDbl(TextBox11.Text) * 1)).ToString.IndexOf(",") + 2).Length - 2 Then
+                If (totale - (CDbl(TextBox11.Text) * 1)).ToString.LastIndexOf(",") = (totale - (CDbl(TextBox11.Text) * 1)).ToString.Length - 2 Then
                     sss = "0"
                 Else
                     If (totale - (CDbl(TextBox11.Text) * 1)).ToString.Substring(0, (totale - (CDbl(TextBox11.Text) * 1)).ToString.IndexOf(",") + 2).LastIndexOf(",") = (totale - (CDbl(TextBox11.Text) * 1)).ToString.Substring(0, (totale - (CDbl(TextBox11.Text) * 1)).ToString.IndexOf(",") + 2).Length - 1 Then
@@ -754,6 +756,11 @@ Partial Public Class Stampabusta
             e.Graphics.DrawString("Data : " & vafondi(Date.Today.DayOfWeek) & ", " & Date.Now.Date.ToString.Substring(0, 10) & " - Busta N° " & TextBox13.Text, arialfontb, Brushes.Black, 50, 770)
 
         End If
+        arialfont.Dispose()
+        arialfontb.Dispose()
+        arialfontn.Dispose()
+        arialfontg.Dispose()
+        arialfontdati.Dispose()
     End Sub
 
 End Class
