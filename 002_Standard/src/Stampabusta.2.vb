@@ -77,6 +77,7 @@ Partial Public Class Stampabusta
 ' Normal runs also reach this label, with Err.Number at 0, so nothing is shown or logged.
 ProcError:
         If Err.Number <> 0 Then
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & Chr(13) & Chr(10) & "Contattare il Fornitore del Software per segnalare l'errore.")
             File.AppendAllText(Application.StartupPath & "\Error.log", Now.Day.ToString & "/" & Now.Month.ToString & "/" & Now.Year.ToString & " Ora:" & Now.Hour & ":" & Now.Minute & " - Error Number: " & Err.Number & " Line:" & Erl() & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & Chr(13) & Chr(10))
         Else
@@ -100,6 +101,7 @@ ProcError:
             End If
 
             PrintPreviewDialog1.ShowDialog()
+            PrintPreviewDialog1.Dispose()
         Else
             PrintPreviewDialog1 = New PrintPreviewDialog
             ' Only the sheet layout is forced to landscape.
@@ -111,6 +113,7 @@ ProcError:
             End If
 
             PrintPreviewDialog1.ShowDialog()
+            PrintPreviewDialog1.Dispose()
         End If
 
     End Sub
