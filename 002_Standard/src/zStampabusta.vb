@@ -230,17 +230,18 @@ Partial Public Class zStampabusta
         If objConnection.State = ConnectionState.Closed Then
             objConnection.Open()
         End If
+        Dim reader As MySqlDataReader = Nothing
         Try
             Dim query As Object
             query = "SELECT Cognome,Nome FROM Anagrafica WHERE ID=@id"
             Dim myCommand As New MySqlCommand(query, objConnection)
             myCommand.Parameters.AddWithValue("@id", IDCliente)
-            Dim reader As MySqlDataReader
             reader = myCommand.ExecuteReader()
             reader.Read()
             DataGridView1.Item(5, ii).Value = reader.Item(0) & " " & reader.Item(1)
             reader.Close()
         Catch ex As Exception
+            If reader IsNot Nothing AndAlso Not reader.IsClosed Then reader.Close()
             DataGridView1.Item(5, ii).Value = "Sconosciuto"
         End Try
 
@@ -249,12 +250,12 @@ Partial Public Class zStampabusta
             query = "SELECT Modello FROM Montature WHERE ID=@id"
             Dim myCommand As New MySqlCommand(query, objConnection)
             myCommand.Parameters.AddWithValue("@id", IDMontatura)
-            Dim reader As MySqlDataReader
             reader = myCommand.ExecuteReader()
             reader.Read()
             DataGridView1.Item(8, ii).Value = reader.Item(0)
             reader.Close()
         Catch ex As Exception
+            If reader IsNot Nothing AndAlso Not reader.IsClosed Then reader.Close()
             DataGridView1.Item(8, ii).Value = "Sconosciuta"
         End Try
 
@@ -263,12 +264,12 @@ Partial Public Class zStampabusta
             query = "SELECT TipoLente FROM Dettagliolentedx WHERE Lente=@lente"
             Dim myCommand As New MySqlCommand(query, objConnection)
             myCommand.Parameters.AddWithValue("@lente", IDLenteDX)
-            Dim reader As MySqlDataReader
             reader = myCommand.ExecuteReader()
             reader.Read()
             DataGridView1.Item(10, ii).Value = reader.Item(0)
             reader.Close()
         Catch ex As Exception
+            If reader IsNot Nothing AndAlso Not reader.IsClosed Then reader.Close()
             DataGridView1.Item(10, ii).Value = "Sconosciuta"
         End Try
 
@@ -277,12 +278,12 @@ Partial Public Class zStampabusta
             query = "SELECT TipoLente FROM Dettagliolentesx WHERE Lente=@lente"
             Dim myCommand As New MySqlCommand(query, objConnection)
             myCommand.Parameters.AddWithValue("@lente", IDLenteSX)
-            Dim reader As MySqlDataReader
             reader = myCommand.ExecuteReader()
             reader.Read()
             DataGridView1.Item(12, ii).Value = reader.Item(0)
             reader.Close()
         Catch ex As Exception
+            If reader IsNot Nothing AndAlso Not reader.IsClosed Then reader.Close()
             DataGridView1.Item(12, ii).Value = "Sconosciuta"
         End Try
     End Sub
