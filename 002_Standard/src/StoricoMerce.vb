@@ -8,6 +8,15 @@ Public Class StoricoMerce
     End Sub
 
 
+    Private Sub StoricoMerce_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles MyBase.FormClosed
+        objConnection.Dispose()
+    End Sub
+
+    Private Function nomeMagazzino(ByVal Mydata() As String, ByVal id As Integer) As String
+        If id < 0 OrElse id > UBound(Mydata) Then Return "non più presente."
+        Return Mydata(id)
+    End Function
+
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         Call storico()
     End Sub
@@ -34,7 +43,7 @@ Public Class StoricoMerce
         Dim cmdA As New OleDbCommand(strSql, objConnection)
         objDataReaderA = cmdA.ExecuteReader
         objDataReaderA.Read()
-        maxid = CInt(objDataReaderA.Item(0))
+        If Not objDataReaderA.IsDBNull(0) Then maxid = CInt(objDataReaderA.Item(0))
         objDataReaderA.Close()
 
         ' The array is indexed directly by warehouse ID, so it spans 0 to maxid. IDs with no
@@ -122,13 +131,13 @@ Public Class StoricoMerce
                     ' column 5, SCARICO names column 6, and SPOSTAMENTO goes from column 5 to
                     ' column 6.
                     If objDataReader1.Item(3).ToString() = "CARICO" Then
-                        lab = "Effettuato CARICO di n°" & objDataReader1.Item(4).ToString() & " ''" & obj & "'' nel magazzino " & Mydata(CInt(objDataReader1.Item(5))).ToString.ToUpper
+                        lab = "Effettuato CARICO di n°" & objDataReader1.Item(4).ToString() & " ''" & obj & "'' nel magazzino " & nomeMagazzino(Mydata, CInt(objDataReader1.Item(5))).ToString.ToUpper
                     End If
                     If objDataReader1.Item(3).ToString() = "SCARICO" Then
-                        lab = "Effettuato SCARICO di n°" & objDataReader1.Item(4).ToString() & " ''" & obj & "'' dal magazzino " & Mydata(CInt(objDataReader1.Item(6))).ToString.ToUpper
+                        lab = "Effettuato SCARICO di n°" & objDataReader1.Item(4).ToString() & " ''" & obj & "'' dal magazzino " & nomeMagazzino(Mydata, CInt(objDataReader1.Item(6))).ToString.ToUpper
                     End If
                     If objDataReader1.Item(3).ToString() = "SPOSTAMENTO" Then
-                        lab = "Effettuato SPOSTAMENTO di n°" & objDataReader1.Item(4).ToString() & " ''" & obj & "'' dal magazzino " & Mydata(CInt(objDataReader1.Item(5))).ToString.ToUpper & " al magazzino " & Mydata(CInt(objDataReader1.Item(6))).ToString.ToUpper
+                        lab = "Effettuato SPOSTAMENTO di n°" & objDataReader1.Item(4).ToString() & " ''" & obj & "'' dal magazzino " & nomeMagazzino(Mydata, CInt(objDataReader1.Item(5))).ToString.ToUpper & " al magazzino " & nomeMagazzino(Mydata, CInt(objDataReader1.Item(6))).ToString.ToUpper
                     End If
                     DataGridView1.Rows(i).Cells(2).Value = lab
                 Next
