@@ -6,6 +6,7 @@ Partial Public Class TessereFidelity
         ' PUNTI stays 0 unless TryParse succeeds. The SCARICA path never uses it.
         Dim PUNTI As Integer
         PUNTI = 0
+        Dim eseguito As Boolean = False
 
         ' The connection is opened only if it is closed, so the updates below share it with
         ' whatever state it was left in.
@@ -267,6 +268,7 @@ Partial Public Class TessereFidelity
                         ' The card is reloaded only after a confirmed operation. This keeps the
                         ' text boxes, which the next AUMENTA or SCALA adds to or subtracts from,
                         ' in step with the stored totals.
+                        eseguito = True
                         Call caricadatifidelity()
                     End If
                 Else
@@ -383,6 +385,7 @@ Partial Public Class TessereFidelity
                             dbAdapterup = commandup.ExecuteScalar
                     End Select
 
+                    eseguito = True
                     Call caricadatifidelity()
 
                 End If
@@ -403,6 +406,7 @@ Partial Public Class TessereFidelity
             objConnection.Open()
         End If
 
+        If eseguito Then
         Dim conversione As String
 
         ' The user name is read from TextBox6 on the Principale form and stored in the Utente
@@ -422,9 +426,10 @@ Partial Public Class TessereFidelity
         Dim command As New System.Data.OleDb.OleDbCommand(sqlstring, objConnection)
         Dim dbAdapter As OleDb.OleDbDataAdapter
 
-        ' Every click reaches this insert, whatever happened above. A log row is written even when
-        ' the criteria are rejected, the quantity is invalid, or a confirmation is answered No.
+        ' Only a confirmed operation is logged: not rejected criteria, an invalid quantity or a
+        ' confirmation answered No.
         dbAdapter = command.ExecuteScalar
+        End If
 
 
         ' The connection is left closed after every click, so the next click opens it again at the
