@@ -10,6 +10,7 @@ Partial Public Class TessereFidelity
     Private Sub riempiTESSERE()
         ' Clearing first keeps repeated calls from duplicating codes.
         Me.ComboBox4.Items.Clear()
+        Me.ComboBox5.Items.Clear()
         Dim contatore As Integer = 0
         If objConnection.State = ConnectionState.Closed Then objConnection.Open()
 
