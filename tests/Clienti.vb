@@ -651,7 +651,7 @@ Public Class Clienti
 
     ' The card of the first client of the register, opened as the user opens it: Anagrafiche >
     ' Anagrafica Clienti (the z register lists on CERCA), VISUALIZZA LA SCHEDA.
-    Private Shared Function ApriScheda(ByVal principale As Form, ByVal remota As Boolean) As Form
+    Friend Shared Function ApriScheda(ByVal principale As Form, ByVal remota As Boolean) As Form
         Dim z As String = If(remota, "z", "")
         Programma.Premi(principale, "ClientiToolStripMenuItem1")
         Dim registro As Form = Modulo(z & "AnagraficaClienti")
