@@ -480,7 +480,7 @@ Partial Public Class DelFattura
             e.Graphics.DrawString(uni & Testo, stampafont1, Brushes.Black, 90 - Int(StringaNC.ToString.Length) * 5 + pluslmarg, 807)
             ' Multiplying each text box by 1 converts its text to a number using the current
             ' culture. Text that is not numeric raises an error and goes to the log handler.
-            TOTFATT = (uni - TotIva) + (TextBox15.Text * 1) + (TextBox16.Text * 1) + (TextBox17.Text * 1)
+            TOTFATT = (uni - TotIva) + If(TextBox15.Text = "", 0, TextBox15.Text * 1) + If(TextBox16.Text = "", 0, TextBox16.Text * 1) + If(TextBox17.Text = "", 0, TextBox17.Text * 1)
             StringaTF = TOTFATT.ToString.Substring(0, TOTFATT.ToString.IndexOf(",") + 2)
             If UBound(Split(TOTFATT, ",")) = 1 Then
                 If StringaTF.LastIndexOf(",") = StringaTF.Length - 2 Then
