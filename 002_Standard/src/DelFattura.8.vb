@@ -599,7 +599,7 @@ Partial Public Class DelFattura
             'imponibile
             'trasporto 
             'spese imballo
-            Dim TTotMerce As Double = ((TotImponIva - TotaleImposte) + CDbl(TextBox15.Text * 1) + CDbl(TextBox16.Text * 1) + CDbl(TextBox17.Text * 1))
+            Dim TTotMerce As Double = ((TotImponIva - TotaleImposte) + If(TextBox15.Text = "", 0, CDbl(TextBox15.Text * 1)) + If(TextBox16.Text = "", 0, CDbl(TextBox16.Text * 1)) + If(TextBox17.Text = "", 0, CDbl(TextBox17.Text * 1)))
 
             TotMerce = TTotMerce.ToString().Substring(0, TTotMerce.ToString().IndexOf(",") + 2)
 
