@@ -445,9 +445,9 @@ Partial Public Class DelFatturaR
             End If
             e.Graphics.DrawString(TOTImp111 & Est, myFont7, Brushes.Black, 90 - (Int(Impo222.ToString.Length) * 5) + X, 807)
 
-            ' Multiplying by 1 forces the text to a number. An empty or non-numeric box raises and
-            ' goes to errore.
-            TOTFat = TOTImp111 - Iva111 + TextBox15.Text * 1 + TextBox16.Text * 1 + TextBox17.Text * 1
+            ' Multiplying by 1 forces the text to a number. An empty box counts as 0; a non-numeric
+            ' box raises and goes to errore.
+            TOTFat = TOTImp111 - Iva111 + If(TextBox15.Text = "", 0, TextBox15.Text * 1) + If(TextBox16.Text = "", 0, TextBox16.Text * 1) + If(TextBox17.Text = "", 0, TextBox17.Text * 1)
             Impo5 = TOTFat.ToString.Substring(0, TOTFat.ToString.IndexOf(",") + 2)
             If UBound(Split(CStr(TOTFat), ",")) = 1 Then
                 If Impo5.LastIndexOf(",") = Impo5.Length - 2 Then
