@@ -409,10 +409,10 @@ Partial Public Class DelFatturaR
             End If
 
             e.Graphics.DrawString(TotaleLira & Impo, FontPOS1, Brushes.Black, 90 - Int(StringaImponibileTotale.ToString().Length) * 5 + X, 807)
-            ' Multiplying by 1 forces the text boxes to be converted to numbers. Empty or
-            ' non-numeric text raises an error that goes to Errore. For example, 200 - 30 + 5 + 0
-            ' + 2,5 = 177,5.
-            TotalePagato = TotaleLira - sommaImponibileTotale + (TextBox15.Text * 1) + (TextBox16.Text * 1) + (TextBox17.Text * 1)
+            ' Multiplying by 1 forces the text boxes to be converted to numbers. An empty box
+            ' counts as 0; non-numeric text raises an error that goes to Errore. For example,
+            ' 200 - 30 + 5 + 0 + 2,5 = 177,5.
+            TotalePagato = TotaleLira - sommaImponibileTotale + If(TextBox15.Text = "", 0, TextBox15.Text * 1) + If(TextBox16.Text = "", 0, TextBox16.Text * 1) + If(TextBox17.Text = "", 0, TextBox17.Text * 1)
             Netto = TotalePagato.ToString.Substring(0, TotalePagato.ToString.IndexOf(",") + 2)
 
             If UBound(Split(CStr(TotalePagato), ",")) = 1 Then
