@@ -402,7 +402,7 @@ Partial Public Class DelPreventivo
             e.Graphics.DrawString(TOIMP & Als, MyFont1D, Brushes.Black, 90 - (Int(TOTCASSAS.ToString.Length) * 5) + Contatore, 807)
 
             'stampiamo il totale imposta e quello da pagare 
-            Dim TOTDA As Double = ((TOIMP - TOTFATT1) + (TextBox15.Text * 1) + (TextBox16.Text * 1) + (TextBox17.Text * 1))
+            Dim TOTDA As Double = ((TOIMP - TOTFATT1) + If(TextBox15.Text = "", 0, TextBox15.Text * 1) + If(TextBox16.Text = "", 0, TextBox16.Text * 1) + If(TextBox17.Text = "", 0, TextBox17.Text * 1))
             ' TOTDA is the taxable total less the cell 7 totals, plus the amounts in TextBox15,
             ' TextBox16 and TextBox17. The "* 1" forces the text to a number, so an empty or
             ' non-numeric box raises an error that jumps to Stamp.
