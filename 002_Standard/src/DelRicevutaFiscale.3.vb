@@ -399,9 +399,9 @@ Partial Class DelRicevutaFiscale
             End If
             e.Graphics.DrawString(ToT & Appoggio, DFont2, Brushes.Black, 90 - Int(TOTADD.ToString.Length) * 5 + x, 807)
 
-            ' Multiplying by 1 converts the text to a number. An empty or non-numeric box raises
-            ' an error that goes to Chiudi1.
-            totfat = ToT - ImponSomma + TextBox15.Text * 1 + TextBox16.Text * 1 + TextBox17.Text * 1
+            ' Multiplying by 1 converts the text to a number. An empty box counts as 0; a
+            ' non-numeric box raises an error that goes to Chiudi1.
+            totfat = ToT - ImponSomma + If(TextBox15.Text = "", 0, TextBox15.Text * 1) + If(TextBox16.Text = "", 0, TextBox16.Text * 1) + If(TextBox17.Text = "", 0, TextBox17.Text * 1)
 
             APPfine = totfat.ToString.Substring(0, totfat.ToString.IndexOf(",") + 2)
 
