@@ -395,10 +395,10 @@ Partial Public Class DelRicevutaFiscale
             End If
             e.Graphics.DrawString(omo & spazio, mod10, Brushes.Black, 90 - Int(Totale_daPagare.ToString.Length) * 5 + punto, 807)
 
-            ' Multiplying by 1 turns the text of the three extra charges into numbers. Empty or
-            ' non-numeric text raises an error and jumps to Err_Hand. For example, omo 122,
-            ' imposta1 22 and charges 5, 0, 0 give 105.
-            Dim omo2 As Double = CDbl(omo - imposta1 + (TextBox15.Text * 1) + (TextBox16.Text * 1) + (TextBox17.Text * 1))
+            ' Multiplying by 1 turns the text of the three extra charges into numbers. An empty
+            ' box counts as 0; non-numeric text raises an error and jumps to Err_Hand. For
+            ' example, omo 122, imposta1 22 and charges 5, 0, 0 give 105.
+            Dim omo2 As Double = CDbl(omo - imposta1 + If(TextBox15.Text = "", 0, TextBox15.Text * 1) + If(TextBox16.Text = "", 0, TextBox16.Text * 1) + If(TextBox17.Text = "", 0, TextBox17.Text * 1))
             Totale_daPagare2 = omo2.ToString.Substring(0, omo2.ToString.IndexOf(",") + 2)
             If UBound(Split(omo2, ",")) = 1 Then
                 If omo2.ToString.LastIndexOf(",") = omo2.ToString.Length - 2 Then
