@@ -520,9 +520,9 @@ Partial Public Class InsFattura
             End If
             e.Graphics.DrawString(TotImponibileRiga1 & Arrotonda, font10, Brushes.Black, 90 - (Int(ImpImponibileR11.ToString.Length) * 5) + spazio, 807)
 
-            ' "* 1" forces the three extra-charge boxes to be read as numbers. An empty or
-            ' non-numeric box throws here.
-            ImpImponibile1 = TotImponibileRiga1 - TotImposta + TextBox15.Text * 1 + TextBox16.Text * 1 + TextBox17.Text * 1
+            ' "* 1" forces the three extra-charge boxes to be read as numbers. An empty box
+            ' counts as 0; a non-numeric box throws here.
+            ImpImponibile1 = TotImponibileRiga1 - TotImposta + If(TextBox15.Text = "", 0, TextBox15.Text * 1) + If(TextBox16.Text = "", 0, TextBox16.Text * 1) + If(TextBox17.Text = "", 0, TextBox17.Text * 1)
             ImpImponibileR2 = ImpImponibile1.ToString.Substring(0, ImpImponibile1.ToString.IndexOf(",") + 2)
             If Split(ImpImponibile1, ",").GetUpperBound(0) = 1 Then
                 If ImpImponibile1.ToString.LastIndexOf(",") = ImpImponibile1.ToString.Length - 2 Then
