@@ -454,10 +454,10 @@ Partial Public Class InsFattura
                 iva5 = 0 : suffisso = ",00"
             End If
             e.Graphics.DrawString(totmanca & suffisso, font10, Brushes.Black, 90 - (Int((str20.ToString.Length) * 5)) + iva5, 807)
-            ' The three charge boxes are turned into numbers by multiplying by 1. Blank or
-            ' non-numeric text raises an error that jumps to L0, and the rest of the summary is
-            ' not drawn. Example: totmanca 122, totiva 22 and charges 5, 0, 0 give 105.
-            stringmanca = totmanca - totiva + (TextBox15.Text * 1) + (TextBox16.Text * 1) + (TextBox17.Text * 1)
+            ' The three charge boxes are turned into numbers by multiplying by 1. A blank box
+            ' counts as 0; non-numeric text raises an error that jumps to L0, and the rest of the
+            ' summary is not drawn. Example: totmanca 122, totiva 22 and charges 5, 0, 0 give 105.
+            stringmanca = totmanca - totiva + If(TextBox15.Text = "", 0, TextBox15.Text * 1) + If(TextBox16.Text = "", 0, TextBox16.Text * 1) + If(TextBox17.Text = "", 0, TextBox17.Text * 1)
             str30 = stringmanca.ToString.Substring(0, stringmanca.ToString.IndexOf(",") + 2)
             If UBound(Split(stringmanca, ",")) = 1 Then
                 If stringmanca.ToString.LastIndexOf(",") = stringmanca.ToString.Length - 2 Then
