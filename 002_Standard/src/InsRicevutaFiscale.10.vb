@@ -409,7 +409,7 @@ Partial Public Class InsRicevutaFiscale
 
 
             'totale iva
-            Dim IVA As Double = ImponibileTotale - totfiltro + (TextBox15.Text * 1) + (TextBox16.Text * 1) + (TextBox17.Text * 1)
+            Dim IVA As Double = ImponibileTotale - totfiltro + If(TextBox15.Text = "", 0, TextBox15.Text * 1) + If(TextBox16.Text = "", 0, TextBox16.Text * 1) + If(TextBox17.Text = "", 0, TextBox17.Text * 1)
             ' IVA here is the taxable total minus the cell 7 total, plus the three amounts in
             ' TextBox15-17. Multiplying by 1 forces the text to a number, and an empty box raises
             ' an error that jumps to L0.
