@@ -556,9 +556,10 @@ Partial Public Class InsRicevutaFiscale
             End If
             e.Graphics.DrawString(GrandTotale & Arrotonda, myFont1, Brushes.Black, 90 - Int(strGrandTotale.ToString.Length) * 5 + Offset, 807)
 
-            ' Multiplying the text by 1 forces it to a number; empty or non-numeric text raises an
-            ' error and jumps to the error block. Example: 244 − 44 + 5 + 0 + 0 = 205.
-            GrandTotaleImponibile = GrandTotale - GrandTotaleImposta + (TextBox15.Text * 1) + (TextBox16.Text * 1) + (TextBox17.Text * 1)
+            ' Multiplying the text by 1 forces it to a number; an empty box counts as 0, and
+            ' non-numeric text raises an error and jumps to the error block. Example: 244 − 44 + 5
+            ' + 0 + 0 = 205.
+            GrandTotaleImponibile = GrandTotale - GrandTotaleImposta + If(TextBox15.Text = "", 0, TextBox15.Text * 1) + If(TextBox16.Text = "", 0, TextBox16.Text * 1) + If(TextBox17.Text = "", 0, TextBox17.Text * 1)
 
             strminchHH = GrandTotaleImponibile.ToString.Substring(0, GrandTotaleImponibile.ToString.IndexOf(",") + 2)
             If UBound(Split(GrandTotaleImponibile, ",", -1, CompareMethod.Binary)) = 1 Then
