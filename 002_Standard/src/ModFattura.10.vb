@@ -546,11 +546,11 @@ Partial Public Class ModFattura
 
             e.Graphics.DrawString(Imponibile & Add, font9, Brushes.Black, 90 - CInt((IMPOstr).ToString.Length) * 5 + Rx, 807) 'imponibile
 
-            ' Multiplying the text boxes by 1 forces numeric conversion. An empty or non-numeric
-            ' box raises an error and sends the page to L0 before the totals are finished.
-            ' Example: a taxable total of 100, a column-7 total of 10 and boxes of 1, 2 and 3 give
-            ' 96.
-            DOUBLEdb = Imponibile - Tot + (TextBox15.Text * 1) + (TextBox16.Text * 1) + (TextBox17.Text * 1)
+            ' Multiplying the text boxes by 1 forces numeric conversion. An empty box counts as 0;
+            ' a non-numeric box raises an error and sends the page to L0 before the totals are
+            ' finished. Example: a taxable total of 100, a column-7 total of 10 and boxes of 1, 2
+            ' and 3 give 96.
+            DOUBLEdb = Imponibile - Tot + If(TextBox15.Text = "", 0, TextBox15.Text * 1) + If(TextBox16.Text = "", 0, TextBox16.Text * 1) + If(TextBox17.Text = "", 0, TextBox17.Text * 1)
 
             IVAPstr = ((DOUBLEdb).ToString.Substring(0, (DOUBLEdb).ToString.IndexOf(",") + 2))
 
