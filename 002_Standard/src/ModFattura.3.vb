@@ -586,8 +586,9 @@ Partial Public Class ModFattura
             e.Graphics.DrawString(TOTFATT & filtro, Font1, Brushes.Black, 90 - (Int(FILTROIVADISCOUNTED.ToString.Length) * 5) + INC2, 807)
 
             ' Multiplying by 1 turns the three charge texts into numbers using the current
-            ' culture. An empty or non-numeric text raises an error and goes to L0.
-            TOTFATTSTR = TOTFATT - TOTNETX + (TextBox15.Text * 1) + (TextBox16.Text * 1) + (TextBox17.Text * 1)
+            ' culture. An empty text counts as 0; a non-numeric text raises an error and goes
+            ' to L0.
+            TOTFATTSTR = TOTFATT - TOTNETX + If(TextBox15.Text = "", 0, TextBox15.Text * 1) + If(TextBox16.Text = "", 0, TextBox16.Text * 1) + If(TextBox17.Text = "", 0, TextBox17.Text * 1)
             FILTROIVADISCOUNTED = TOTFATTSTR.ToString.Substring(0, TOTFATTSTR.ToString.IndexOf(",") + 2)
 
             If Not UBound(Split(TOTFATTSTR, ",")) = 1 Then
