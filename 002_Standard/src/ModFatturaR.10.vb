@@ -384,10 +384,10 @@ Partial Public Class ModFatturaR
             e.Graphics.DrawString(TotCompl & resto, Ft12, Brushes.Black, 90 - Int(giocom2.ToString.Length) * 5 + pto, 807)
 
             Dim TotDoc As Double
-            ' Multiplying by 1 forces the three extra-charge texts to numbers. An empty or
-            ' non-numeric box raises an error and jumps to Salva. For example, 122 - 10 + 5 + 0 +
-            ' 0 = 117.
-            TotDoc = TotCompl - TOTImp + (TextBox15.Text * 1) + (TextBox16.Text * 1) + (TextBox17.Text * 1)
+            ' Multiplying by 1 forces the three extra-charge texts to numbers. An empty box counts
+            ' as 0; a non-numeric box raises an error and jumps to Salva. For example, 122 - 10 +
+            ' 5 + 0 + 0 = 117.
+            TotDoc = TotCompl - TOTImp + If(TextBox15.Text = "", 0, TextBox15.Text * 1) + If(TextBox16.Text = "", 0, TextBox16.Text * 1) + If(TextBox17.Text = "", 0, TextBox17.Text * 1)
             Dim giobmc As String
             giobmc = TotDoc.ToString.Substring(0, TotDoc.ToString.IndexOf(",") + 2)
             If UBound(Split(TotDoc, ",")) = 1 Then
