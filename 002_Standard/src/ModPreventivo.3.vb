@@ -429,9 +429,9 @@ Partial Public Class ModPreventivo
             End If
             e.Graphics.DrawString(TotMerce & MyString, fontP10, Brushes.Black, 90 - (Int(TotMerceStr.ToString.Length) * 5) + lunghezza, 807)
 
-            ' Multiplying each text box by 1 forces a numeric conversion. Empty or non-numeric
-            ' text raises an error and jumps to L0.
-            TotMargine = TotMerce - TotSpeseTrasp + (TextBox15.Text * 1) + (TextBox16.Text * 1) + (TextBox17.Text * 1)
+            ' Multiplying each text box by 1 forces a numeric conversion. An empty box counts
+            ' as 0; non-numeric text raises an error and jumps to L0.
+            TotMargine = TotMerce - TotSpeseTrasp + If(TextBox15.Text = "", 0, TextBox15.Text * 1) + If(TextBox16.Text = "", 0, TextBox16.Text * 1) + If(TextBox17.Text = "", 0, TextBox17.Text * 1)
             TotMargineStr = TotMargine.ToString.Substring(0, TotMargine.ToString.IndexOf(",") + 2)
             If UBound(Split(TotMargine, ",")) = 1 Then
                 If TotMargine.ToString.LastIndexOf(",") = TotMargine.ToString.Length - 2 Then
