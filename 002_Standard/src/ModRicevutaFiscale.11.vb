@@ -461,9 +461,9 @@ Partial Public Class ModRicevutaFiscale
             e.Graphics.DrawString(totdoc & a, fontratiL, Brushes.Black, 90 - Int(cent.ToString.Length) * 5 + Viva, 807) 'carta libera
 
 
-            ' Multiplying by 1 turns the text of TextBox15 to TextBox17 into numbers. Empty or
-            ' non-numeric text raises an error, which jumps to errH and stops the page.
-            totimpnet = totdoc - totimpnet + (TextBox15.Text * 1) + (TextBox16.Text * 1) + (TextBox17.Text * 1)  '845,1825  335,57 -509,6125=171,0575+45+10=226,06
+            ' Multiplying by 1 turns the text of TextBox15 to TextBox17 into numbers. An empty box
+            ' counts as 0; non-numeric text raises an error, which jumps to errH and stops the page.
+            totimpnet = totdoc - totimpnet + If(TextBox15.Text = "", 0, TextBox15.Text * 1) + If(TextBox16.Text = "", 0, TextBox16.Text * 1) + If(TextBox17.Text = "", 0, TextBox17.Text * 1)  '845,1825  335,57 -509,6125=171,0575+45+10=226,06
             netto = totimpnet.ToString.Substring(0, totimpnet.ToString.IndexOf(",") + 2)
             If UBound(Split(totimpnet, ",")) = 1 Then '5,555 - totale iva  0,56
                 If totimpnet.ToString.LastIndexOf(",") = totimpnet.ToString.Length - 2 Then
