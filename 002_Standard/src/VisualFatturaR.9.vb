@@ -430,10 +430,10 @@ Partial Public Class VisualFatturaR
             e.Graphics.DrawString(TotaleImballo & stringa, Fonte10, System.Drawing.Brushes.Black, 90 - (Int(TotaleImballoSTR.ToString.Length) * 5) + posizioneVerticale, 807)
 
             Dim TotaleFatture, SCG As Double
-            ' The three extra charges are converted from text with the current culture. Empty or
-            ' non-numeric text raises an error that ends the page at ErrHandler. Goods of 1000, a
-            ' cell-7 total of 100 and charges of 10, 20 and 0 give 930.
-            TotaleFatture = TotaleImballo - TotNetto + (TextBox15.Text * 1) + (TextBox16.Text * 1) + (TextBox17.Text * 1)
+            ' The three extra charges are converted from text with the current culture. An empty
+            ' box counts as 0; non-numeric text raises an error that ends the page at ErrHandler.
+            ' Goods of 1000, a cell-7 total of 100 and charges of 10, 20 and 0 give 930.
+            TotaleFatture = TotaleImballo - TotNetto + If(TextBox15.Text = "", 0, TextBox15.Text * 1) + If(TextBox16.Text = "", 0, TextBox16.Text * 1) + If(TextBox17.Text = "", 0, TextBox17.Text * 1)
 
             TotaleFattureSTR = TotaleFatture.ToString.Substring(0, TotaleFatture.ToString.IndexOf(",") + 2)
             If UBound(Split((TotaleFatture), ",", -1, (CompareMethod.Binary))) = 1 Then
