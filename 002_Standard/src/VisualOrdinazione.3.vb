@@ -453,9 +453,10 @@ Partial Public Class VisualOrdinazione
             End If
             e.Graphics.DrawString(TOTALONE2 & SS, FontD10, Brushes.Black, 90 - Int(script22.ToString.Length) * 5 + dd, 807)
 
-            ' Multiplying by 1 converts the text using the current culture. Empty or non-numeric
-            ' text raises an error and jumps to LABEL22, and the rest of the page is not drawn.
-            TOTALONE3 = (TOTALONE2 - TOTALONE) + TextBox15.Text * 1 + TextBox16.Text * 1 + TextBox17.Text * 1
+            ' Multiplying by 1 converts the text using the current culture. An empty box counts
+            ' as 0; non-numeric text raises an error and jumps to LABEL22, and the rest of the
+            ' page is not drawn.
+            TOTALONE3 = (TOTALONE2 - TOTALONE) + If(TextBox15.Text = "", 0, TextBox15.Text * 1) + If(TextBox16.Text = "", 0, TextBox16.Text * 1) + If(TextBox17.Text = "", 0, TextBox17.Text * 1)
             Script223 = TOTALONE3.ToString.Substring(0, TOTALONE3.ToString.IndexOf(",") + 2)
             If UBound(Split(TOTALONE3, ",")) = 1 Then
                 If TOTALONE3.ToString.LastIndexOf(",") = TOTALONE3.ToString.Length - 2 Then
