@@ -417,10 +417,10 @@ Partial Public Class VisualPreventivo
             End If
             e.Graphics.DrawString(num + numA + numt + numS & scrivo, myfont10, Brushes.Black, 90 - (Int((TOTVadaM.ToString.Length)) * 5) + r, 807)
 
-            ' Multiplying the shipping text boxes by 1 converts their text to numbers. Empty or
-            ' non-numeric text raises an error, which jumps to L0 and leaves the rest of the
-            ' totals undrawn.
-            TOTAPPOx = num + numA + numt + numS - ColmNetto + (TextBox15.Text * 1) + (TextBox16.Text * 1) + (TextBox17.Text * 1)
+            ' Multiplying the shipping text boxes by 1 converts their text to numbers. An empty
+            ' box counts as 0; non-numeric text raises an error, which jumps to L0 and leaves the
+            ' rest of the totals undrawn.
+            TOTAPPOx = num + numA + numt + numS - ColmNetto + If(TextBox15.Text = "", 0, TextBox15.Text * 1) + If(TextBox16.Text = "", 0, TextBox16.Text * 1) + If(TextBox17.Text = "", 0, TextBox17.Text * 1)
             TOTVadaM2 = TOTAPPOx.ToString.Substring(0, TOTAPPOx.ToString.IndexOf(",") + 2)
             If UBound(Split(TOTAPPOx, ",")) = 1 Then
                 If TOTAPPOx.ToString.LastIndexOf(",") = TOTAPPOx.ToString.Length - 2 Then
