@@ -412,7 +412,7 @@ Partial Public Class VisualRicevutaFiscale
             'TOTALE
             '-------------------------------------------------------------------
 
-            totGen = totSomme - sottot + CDbl(TextBox15.Text * 1) + CDbl(TextBox16.Text * 1) + CDbl(TextBox17.Text * 1)
+            totGen = totSomme - sottot + If(TextBox15.Text = "", 0, CDbl(TextBox15.Text * 1)) + If(TextBox16.Text = "", 0, CDbl(TextBox16.Text * 1)) + If(TextBox17.Text = "", 0, CDbl(TextBox17.Text * 1))
             Totale2 = totGen.ToString.Substring(0, totGen.ToString.IndexOf(",") + 2)
             If UBound(Split(totGen, ",")) = 1 Then
                 If totGen.ToString.LastIndexOf(",") = totGen.ToString.Length - 2 Then
