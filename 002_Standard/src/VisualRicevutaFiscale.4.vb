@@ -444,9 +444,9 @@ Partial Public Class VisualRicevutaFiscale
             End If
             e.Graphics.DrawString(somma1 & testo, MyFont, Brushes.Black, 90 - (Int(STRUM.ToString.Length) * 5) + NonSbarro, 807)
 
-            ' The "* 1" forces the three text boxes to numbers. An empty or non-numeric box
-            ' throws, and the totals stop at ImageDati.
-            Dim Sommatot As Double = somma1 - ivasomme + TextBox15.Text * 1 + TextBox16.Text * 1 + TextBox17.Text * 1
+            ' The "* 1" forces the three text boxes to numbers. An empty box counts as 0; a
+            ' non-numeric box throws, and the totals stop at ImageDati.
+            Dim Sommatot As Double = somma1 - ivasomme + If(TextBox15.Text = "", 0, TextBox15.Text * 1) + If(TextBox16.Text = "", 0, TextBox16.Text * 1) + If(TextBox17.Text = "", 0, TextBox17.Text * 1)
             Spliting = Sommatot.ToString.Substring(0, Sommatot.ToString.IndexOf(",") + 2)
 
             If UBound(Split(Sommatot, ",")) = 1 Then
