@@ -503,9 +503,10 @@ Partial Public Class zDelFattura
             End If
             e.Graphics.DrawString((imponibile1 & y), Fnt1, Brushes.Black, 90 - (Int(ts.ToString.Length) * 5) + x, 807)
 
-            ' Multiplying by 1 turns each charge box into a number. Empty or non-numeric text
-            ' raises and jumps to Gestione. For example, 1000 - 50 + 10 + 0 + 5 = 965.
-            Dim Totfattdafatt As Double = (imponibile1 - i3 + (TextBox15.Text * 1) + (TextBox16.Text * 1) + (TextBox17.Text * 1))
+            ' Multiplying by 1 turns each charge box into a number. An empty box counts as 0;
+            ' non-numeric text raises and jumps to Gestione. For example, 1000 - 50 + 10 + 0 + 5
+            ' = 965.
+            Dim Totfattdafatt As Double = (imponibile1 - i3 + If(TextBox15.Text = "", 0, TextBox15.Text * 1) + If(TextBox16.Text = "", 0, TextBox16.Text * 1) + If(TextBox17.Text = "", 0, TextBox17.Text * 1))
 
             Tx = Totfattdafatt.ToString.Substring(0, Totfattdafatt.ToString.IndexOf(",") + 2)
             If UBound(Split(Totfattdafatt, ",")) = 1 Then
