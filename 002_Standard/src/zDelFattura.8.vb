@@ -494,9 +494,9 @@ Partial Public Class zDelFattura
             'SPESE
             Dim TotaleCompleto As Double
             ' The three expense boxes are converted from text through the current culture. An
-            ' empty or non-numeric box raises an error and jumps to L0, so the totals are not
-            ' finished.
-            TotaleCompleto = Totale - TotaleIvaSconto + CDbl(TextBox15.Text * 1.0) + CDbl(TextBox16.Text * 1.0) + CDbl(TextBox17.Text * 1.0)
+            ' empty box counts as 0; a non-numeric box raises an error and jumps to L0, so the
+            ' totals are not finished.
+            TotaleCompleto = Totale - TotaleIvaSconto + If(TextBox15.Text = "", 0, CDbl(TextBox15.Text * 1.0)) + If(TextBox16.Text = "", 0, CDbl(TextBox16.Text * 1.0)) + If(TextBox17.Text = "", 0, CDbl(TextBox17.Text * 1.0))
             Dim TotaleStringaCorretta As String = TotaleCompleto.ToString.Substring(0, TotaleCompleto.ToString.IndexOf(",") + 2)
             If UBound(Split(TotaleCompleto, ",")) = 1 Then
                 If TotaleStringaCorretta.LastIndexOf(",") = TotaleStringaCorretta.Length - 2 Then
