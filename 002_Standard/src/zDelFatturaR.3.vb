@@ -457,9 +457,9 @@ Partial Public Class zDelFatturaR
 
             Dim Totfatt As Double
             ' Multiplying by 1 converts the text boxes to numbers using the current culture.
-            ' Empty or non-numeric text raises an error and goes to L0. For example, 300 - 50
-            ' + 10 + 0 + 5 = 265.
-            Totfatt = (Netto - RIGHEFATTURATE) + (TextBox15.Text * 1) + (TextBox16.Text * 1) + (TextBox17.Text * 1)
+            ' An empty box counts as 0; non-numeric text raises an error and goes to L0. For
+            ' example, 300 - 50 + 10 + 0 + 5 = 265.
+            Totfatt = (Netto - RIGHEFATTURATE) + If(TextBox15.Text = "", 0, TextBox15.Text * 1) + If(TextBox16.Text = "", 0, TextBox16.Text * 1) + If(TextBox17.Text = "", 0, TextBox17.Text * 1)
 
             FTotfatt = Totfatt.ToString.Substring(0, Totfatt.ToString.IndexOf(",") + 2)
             If UBound(Split(Totfatt, ",")) = 1 Then
