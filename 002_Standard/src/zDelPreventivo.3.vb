@@ -343,9 +343,9 @@ Partial Public Class zDelPreventivo
             e.Graphics.DrawString(TotaleImpo1 & Ivato, Azzurro, Brushes.Black, 90 - Int(strTotaleImpo1.ToString.Length) * 5 + x, 807)
 
             ' This sums the total taxable minus the cell 7 total plus the three extra charges.
-            ' Multiplying by 1 turns the text into a number, and an empty or non-numeric box
-            ' raises an error that goes to Err900.
-            Dim TotaleDare As Double = CDbl(TotaleImpo1 - TotaleImpo2 + CDbl(TextBox15.Text * 1) + CDbl(TextBox16.Text * 1) + CDbl(TextBox17.Text * 1))
+            ' Multiplying by 1 turns the text into a number; an empty box counts as 0, and a
+            ' non-numeric box raises an error that goes to Err900.
+            Dim TotaleDare As Double = CDbl(TotaleImpo1 - TotaleImpo2 + If(TextBox15.Text = "", 0, CDbl(TextBox15.Text * 1)) + If(TextBox16.Text = "", 0, CDbl(TextBox16.Text * 1)) + If(TextBox17.Text = "", 0, CDbl(TextBox17.Text * 1)))
 
             strTotaleDare = TotaleDare.ToString.Substring(0, TotaleDare.ToString.IndexOf(",") + 2)
             If UBound(Split(TotaleDare, ",")) = 1 Then
