@@ -560,10 +560,10 @@ Partial Public Class zDelRicevutaFiscale
             e.Graphics.DrawString(TOTAIVA & VirgolaPV, FontMedio, Brushes.Black, 90 - Int(TEMP2.ToString.Length) * 5 + VirgolaOK, 807)
             'calcolo Totale documento
             Dim TOTALEFINALE As Double
-            ' Multiplying by 1 turns the text into a number in the current culture. An empty or
-            ' non-numeric box raises an error and jumps to L0. For example, net 200, Cells(7)
-            ' total 50 and charges 2, 0 and 5 give 157.
-            TOTALEFINALE = TOTAIVA - TOTRIGHEIVA1 + (TextBox15.Text * 1) + (TextBox16.Text * 1) + (TextBox17.Text * 1) 'spese varie, bolli e spedizioni
+            ' Multiplying by 1 turns the text into a number in the current culture. An empty box
+            ' counts as 0; a non-numeric box raises an error and jumps to L0. For example, net
+            ' 200, Cells(7) total 50 and charges 2, 0 and 5 give 157.
+            TOTALEFINALE = TOTAIVA - TOTRIGHEIVA1 + If(TextBox15.Text = "", 0, TextBox15.Text * 1) + If(TextBox16.Text = "", 0, TextBox16.Text * 1) + If(TextBox17.Text = "", 0, TextBox17.Text * 1) 'spese varie, bolli e spedizioni
             TEMPFINALE = TOTALEFINALE.ToString.Substring(0, TOTALEFINALE.ToString.IndexOf(",") + 2)
             If UBound(Split(TOTALEFINALE, ",", -1, CompareMethod.Binary), 1) = 1 Then
                 If TOTALEFINALE.ToString.LastIndexOf(",") = TOTALEFINALE.ToString.Length - 2 Then
