@@ -433,9 +433,9 @@ Partial Public Class zDelRicevutaFiscale
             e.Graphics.DrawString(gTotaleImponibile & Varesp, c2font, Brushes.Black, 90 - Int(Attesaimponib.ToString.Length) * 5 + Span, 807)
 
 
-            ' Multiplying by 1 turns the text boxes into numbers. An empty or non-numeric box
-            ' raises an error and sends control to L0, so nothing below is printed.
-            ritesentige = gTotaleImponibile - totalespto + (TextBox15.Text * 1) + (TextBox16.Text * 1) + (TextBox17.Text * 1)
+            ' Multiplying by 1 turns the text boxes into numbers. An empty box counts as 0; a
+            ' non-numeric box raises an error and sends control to L0, so nothing below is printed.
+            ritesentige = gTotaleImponibile - totalespto + If(TextBox15.Text = "", 0, TextBox15.Text * 1) + If(TextBox16.Text = "", 0, TextBox16.Text * 1) + If(TextBox17.Text = "", 0, TextBox17.Text * 1)
 
             varimpsospeso = ritesentige.ToString.Substring(0, ritesentige.ToString.IndexOf(",") + 2)
             If UBound(Split(ritesentige, ",")) = 1 Then
