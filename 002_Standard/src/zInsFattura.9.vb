@@ -485,7 +485,7 @@ Partial Public Class zInsFattura
             e.Graphics.DrawString(TOTDOC & importo, FONT10, Brushes.Black, 90 - (Int(TOTALESCORPORO.ToString.Length) * 5) + SPAZIO, 807)
 
             'MARGINE
-            Margine = TOTDOC - TOTALEIVA + TextBox15.Text * 1 + TextBox16.Text * 1 + TextBox17.Text * 1
+            Margine = TOTDOC - TOTALEIVA + If(TextBox15.Text = "", 0, TextBox15.Text * 1) + If(TextBox16.Text = "", 0, TextBox16.Text * 1) + If(TextBox17.Text = "", 0, TextBox17.Text * 1)
             ' Margine on the line above is the summed amounts minus the VAT plus the three
             ' ancillary costs. Multiplying by 1 forces each text box to a number, and a blank or
             ' non-numeric box raises an error and jumps to L0.
