@@ -488,7 +488,7 @@ Partial Public Class zInsRicevutaFiscale
 
 
             'Imposta 
-            imposta = (sommaimponibile - totalefinale) + (TextBox15.Text * 1) + (TextBox16.Text * 1) + (TextBox17.Text * 1)
+            imposta = (sommaimponibile - totalefinale) + If(TextBox15.Text = "", 0, TextBox15.Text * 1) + If(TextBox16.Text = "", 0, TextBox16.Text * 1) + If(TextBox17.Text = "", 0, TextBox17.Text * 1)
             impostastr = imposta.ToString.Substring(0, imposta.ToString.IndexOf(",") + 2)
 
             If UBound(Split(imposta, ",")) = 1 Then
