@@ -423,9 +423,9 @@ Partial Public Class zInsRicevutaFiscale
             e.Graphics.DrawString(Da & text, font, Brushes.Black, 90 - (Int(stringamonteo.ToString.Length) * 5) + camponuovo, 807)
 
             Dim result As Double
-            ' Multiplying each payment box by 1 forces its text into a number. An empty or
-            ' non-numeric box raises an error, and the page ends at Errore.
-            result = Da - totaleimpo + (TextBox15.Text * 1) + (TextBox16.Text * 1) + (TextBox17.Text * 1)
+            ' Multiplying each payment box by 1 forces its text into a number. An empty box
+            ' counts as 0; a non-numeric box raises an error, and the page ends at Errore.
+            result = Da - totaleimpo + If(TextBox15.Text = "", 0, TextBox15.Text * 1) + If(TextBox16.Text = "", 0, TextBox16.Text * 1) + If(TextBox17.Text = "", 0, TextBox17.Text * 1)
             stringaiva3 = result.ToString.Substring(0, result.ToString.IndexOf(",") + 2)
             If UBound(Split(result, ",")) = 1 Then
                 If result.ToString.LastIndexOf(",") = result.ToString.Length - 2 Then
