@@ -598,10 +598,10 @@ Partial Public Class zModFattura
 
             e.Graphics.DrawString(TotImpInt & Zeri, font5, Brushes.Black, 90 - (Int(IVAT.ToString.Length) * 5) + Spazi, 807) 'Totale Imponibile Non Scontato
             Dim TotTot As Double
-            ' Multiplying by 1 converts each charge text to a number using VB rules, so an empty
-            ' box raises a conversion error and the page ends through L0. Example: 500 − 50 + 10 +
-            ' 0 + 5 = 465.
-            TotTot = TotImpInt - TotPiva + (TextBox15.Text * 1) + (TextBox16.Text * 1) + (TextBox17.Text * 1)
+            ' Multiplying by 1 converts each charge text to a number using VB rules. An empty box
+            ' counts as 0; a non-numeric box raises a conversion error and the page ends through
+            ' L0. Example: 500 − 50 + 10 + 0 + 5 = 465.
+            TotTot = TotImpInt - TotPiva + If(TextBox15.Text = "", 0, TextBox15.Text * 1) + If(TextBox16.Text = "", 0, TextBox16.Text * 1) + If(TextBox17.Text = "", 0, TextBox17.Text * 1)
             IVATot = TotTot.ToString.Substring(0, (TotTot.ToString.IndexOf(",") + 2))
             If UBound(Split(TotTot, ",")) = 1 Then
                 If TotTot.ToString.LastIndexOf(",") = TotTot.ToString.Length - 2 Then
