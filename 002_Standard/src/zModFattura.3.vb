@@ -532,9 +532,9 @@ Partial Public Class zModFattura
             End If
 
             e.Graphics.DrawString(TotaleImponibile & y, FontSmall, Brushes.Black, 90 - (Int(T2.ToString.Length) * 5) + x, 807)
-            ' Multiplying by 1 turns the three charge boxes into numbers. An empty or non-numeric
-            ' box raises and goes to the handler.
-            Totale = TotaleImponibile - TotaleImposta + (TextBox15.Text * 1) + (TextBox16.Text * 1) + (TextBox17.Text * 1)
+            ' Multiplying by 1 turns the three charge boxes into numbers. An empty box counts
+            ' as 0; a non-numeric box raises and goes to the handler.
+            Totale = TotaleImponibile - TotaleImposta + If(TextBox15.Text = "", 0, TextBox15.Text * 1) + If(TextBox16.Text = "", 0, TextBox16.Text * 1) + If(TextBox17.Text = "", 0, TextBox17.Text * 1)
             T3 = Totale.ToString.Substring(0, Totale.ToString.IndexOf(",") + 2)
             If UBound(Split(Totale, ",")) = 1 Then
                 If Totale.ToString.LastIndexOf(",") = Totale.ToString.Length - 2 Then
