@@ -403,9 +403,9 @@ Partial Class zModFatturaR
             End If
             e.Graphics.DrawString(TotDocument & ValoreNumerico, fnt, Brushes.Black, 90 - Int(TotDocumento.ToString.Length) * 5 + spazio, 807)
             ' Multiplying the box texts by 1 forces a numeric conversion under the current
-            ' culture. Empty or non-numeric text raises an error, which jumps to L0 and ends the
-            ' page there.
-            Dim totfattureB As Double = TotDocument - VTOT + TextBox15.Text * 1 + TextBox16.Text * 1 + TextBox17.Text * 1
+            ' culture. An empty box counts as 0; non-numeric text raises an error, which jumps to
+            ' L0 and ends the page there.
+            Dim totfattureB As Double = TotDocument - VTOT + If(TextBox15.Text = "", 0, TextBox15.Text * 1) + If(TextBox16.Text = "", 0, TextBox16.Text * 1) + If(TextBox17.Text = "", 0, TextBox17.Text * 1)
             ValoreCalcolatoNewR = totfattureB.ToString.Substring(0, totfattureB.ToString.IndexOf(",") + 2)
             If UBound(Split(totfattureB, ",")) = 1 Then
                 If totfattureB.ToString.LastIndexOf(",") = totfattureB.ToString.Length - 2 Then
