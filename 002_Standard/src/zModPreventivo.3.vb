@@ -382,7 +382,7 @@ Partial Public Class zModPreventivo
             ' TextBox15-17 are the extra charges. Multiplying by 1 forces numeric conversion, so
             ' non-numeric text raises an error and jumps to Errore. Example: taxable total 200,
             ' column-7 total 20 and charges 5, 0, 0 give 185.
-            Ivadfd = (TotImpT - TOTomem) + (TextBox15.Text * 1) + (TextBox16.Text * 1) + (TextBox17.Text * 1)
+            Ivadfd = (TotImpT - TOTomem) + If(TextBox15.Text = "", 0, TextBox15.Text * 1) + If(TextBox16.Text = "", 0, TextBox16.Text * 1) + If(TextBox17.Text = "", 0, TextBox17.Text * 1)
             SRigIva = Ivadfd.ToString.Substring(0, Ivadfd.ToString.IndexOf(",") + 2)
             If UBound(Split(Ivadfd, ",")) = 1 Then
                 If Ivadfd.ToString.LastIndexOf(",") = Ivadfd.ToString.Length - 2 Then
