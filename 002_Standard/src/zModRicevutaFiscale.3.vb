@@ -492,7 +492,7 @@ Partial Public Class zModRicevutaFiscale
             e.Graphics.DrawString(ImpTotale & Accodamento, fntngr, System.Drawing.Brushes.Black, 90 - Int(ImpTotaleS.ToString.Length) * 5 + NSpazi, 807)
 
             'imponibile netto con le spese
-            ImpNetto = ImpTotale - ScontoTotale + TextBox15.Text * 1 + TextBox16.Text * 1 + TextBox17.Text * 1
+            ImpNetto = ImpTotale - ScontoTotale + If(TextBox15.Text = "", 0, TextBox15.Text * 1) + If(TextBox16.Text = "", 0, TextBox16.Text * 1) + If(TextBox17.Text = "", 0, TextBox17.Text * 1)
             ImpNettoS = ImpNetto.ToString.Substring(0, ImpNetto.ToString.IndexOf(",") + 2)
             If UBound(Split(CStr(ImpNetto), ",", -1, CompareMethod.Binary)) = 1 Then
                 If ImpNetto.ToString.LastIndexOf(",") = ImpNetto.ToString.Length - 2 Then
