@@ -556,7 +556,7 @@ Partial Public Class zVisualFattura
 
             ' Multiplying by 1 turns the three text box amounts into numbers. The text is read
             ' with the current culture's decimal separator.
-            Dim TotDoc As Double = tot_Imposta - Iva_SQ + (TextBox15.Text * 1) + (TextBox16.Text * 1) + (TextBox17.Text * 1)
+            Dim TotDoc As Double = tot_Imposta - Iva_SQ + If(TextBox15.Text = "", 0, TextBox15.Text * 1) + If(TextBox16.Text = "", 0, TextBox16.Text * 1) + If(TextBox17.Text = "", 0, TextBox17.Text * 1)
             DeciTot = TotDoc.ToString.Substring(0, TotDoc.ToString.IndexOf(",") + 2)
             If UBound(Split(TotDoc, ",")) = 1 Then
                 If TotDoc.ToString.LastIndexOf(",") = TotDoc.ToString.Length - 2 Then
