@@ -483,9 +483,9 @@ Partial Public Class zVisualPreventivo
 
             e.Graphics.DrawString(ris & y, newFont1, Brushes.Black, 90 - Int(A.ToString.Length) * 5 + x, 807)
 
-            ' Multiplying by 1 forces the text of each box into a number. An empty or non-numeric
-            ' box raises an error, which jumps to EsciDati.
-            TotDoc = (ris - Arr0) + (TextBox15.Text * 1) + (TextBox16.Text * 1) + (TextBox17.Text * 1)
+            ' Multiplying by 1 forces the text of each box into a number. An empty box counts
+            ' as 0; a non-numeric box raises an error, which jumps to EsciDati.
+            TotDoc = (ris - Arr0) + If(TextBox15.Text = "", 0, TextBox15.Text * 1) + If(TextBox16.Text = "", 0, TextBox16.Text * 1) + If(TextBox17.Text = "", 0, TextBox17.Text * 1)
 
             S = TotDoc.ToString.Substring(0, TotDoc.ToString.IndexOf(",") + 2)
 
