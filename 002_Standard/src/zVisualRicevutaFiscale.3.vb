@@ -472,9 +472,9 @@ Partial Public Class zVisualRicevutaFiscale
             e.Graphics.DrawString(stringa1 & y, f1, Brushes.Black, 90 - Int(TotaleGenerale.ToString.Length) * 5 + x, 807)
 
             ' Multiplying the text by 1 converts it to a number using the current culture. An
-            ' empty or non-numeric box raises an error, which jumps to L0. For example, 122 - 22 +
-            ' 0 + 0 + 5 gives 105.
-            TotaleNetto = stringa1 - SommaImposta + (TextBox15.Text * 1) + (TextBox16.Text * 1) + (TextBox17.Text * 1)
+            ' empty box counts as 0; a non-numeric box raises an error, which jumps to L0. For
+            ' example, 122 - 22 + 0 + 0 + 5 gives 105.
+            TotaleNetto = stringa1 - SommaImposta + If(TextBox15.Text = "", 0, TextBox15.Text * 1) + If(TextBox16.Text = "", 0, TextBox16.Text * 1) + If(TextBox17.Text = "", 0, TextBox17.Text * 1)
 
             TotaleGenerale1 = TotaleNetto.ToString.Substring(0, CInt(TotaleGenerale1.ToString.IndexOf(",")) + 2)
             If UBound(Split(TotaleNetto, ",")) = 1 Then
