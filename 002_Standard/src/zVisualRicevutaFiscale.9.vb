@@ -473,9 +473,10 @@ Partial Public Class zVisualRicevutaFiscale
             e.Graphics.DrawString(TOT & Virgola, FontNormale1, Brushes.Black, 90 - Int(StrTot.ToString.Length) * 5 + Col, 807)
 
 
-            ' Multiplying by 1 converts the three text boxes to numbers. Empty or non-numeric text
-            ' raises an error and jumps to Errore, so nothing after this point is printed.
-            TOTFATTURA = TOT - ImposteTOT + TextBox15.Text * 1 + TextBox16.Text * 1 + TextBox17.Text * 1
+            ' Multiplying by 1 converts the three text boxes to numbers. An empty box counts as 0;
+            ' non-numeric text raises an error and jumps to Errore, so nothing after this point is
+            ' printed.
+            TOTFATTURA = TOT - ImposteTOT + If(TextBox15.Text = "", 0, TextBox15.Text * 1) + If(TextBox16.Text = "", 0, TextBox16.Text * 1) + If(TextBox17.Text = "", 0, TextBox17.Text * 1)
 
             StrTotFattura = TOTFATTURA.ToString.Substring(0, TOTFATTURA.ToString.IndexOf(",") + 2)
             If UBound(Split(TOTFATTURA, ",")) = 1 Then
