@@ -532,10 +532,10 @@ Partial Public Class DelOrdinazione
 
             Dim TOTTT As Double
 
-            ' The total adds the three charge boxes to taxable minus deductions. An empty or
-            ' non-numeric box makes CDbl raise, which jumps to errorHandler and skips the rest of
+            ' The total adds the three charge boxes to taxable minus deductions. An empty box
+            ' counts as 0; a non-numeric box makes CDbl raise, which jumps to errorHandler and skips the rest of
             ' the page.
-            TOTTT = (TOTSC) - TOTIVAS + (CDbl(TextBox15.Text) * 1) + (CDbl(TextBox16.Text) * 1) + (CDbl(TextBox17.Text) * 1)
+            TOTTT = (TOTSC) - TOTIVAS + If(TextBox15.Text = "", 0, CDbl(TextBox15.Text) * 1) + If(TextBox16.Text = "", 0, CDbl(TextBox16.Text) * 1) + If(TextBox17.Text = "", 0, CDbl(TextBox17.Text) * 1)
             TOTSCO = TOTTT.ToString.Substring(0, TOTTT.ToString.IndexOf(",") + 2)
 
 
