@@ -433,9 +433,9 @@ Partial Public Class InsPreventivo
             Dim VSPESETRASP As Double
 
             ' Multiplying by 1 turns each text box into a number, so the values are added rather
-            ' than joined as text. An empty or non-numeric box raises an error that jumps to L0,
+            ' than joined as text. An empty box counts as 0; a non-numeric box raises an error that jumps to L0,
             ' so the rest of the footer is not drawn.
-            VSPESETRASP = VTot - TotImposta + 1 * TextBox15.Text + 1 * TextBox16.Text + 1 * TextBox17.Text
+            VSPESETRASP = VTot - TotImposta + If(TextBox15.Text = "", 0, 1 * TextBox15.Text) + If(TextBox16.Text = "", 0, 1 * TextBox16.Text) + If(TextBox17.Text = "", 0, 1 * TextBox17.Text)
 
             '************PORTO SPESE TRASPORTO E VARIE********************************************************************************************
             ANTSPESE = VSPESETRASP.ToString.Substring(0, VSPESETRASP.ToString.IndexOf(",") + 2)
