@@ -462,7 +462,7 @@ Partial Public Class ModFatturaR
             e.Graphics.DrawString(TotalePagamento & Zeri, F2, Brushes.Black, 90 - Int(STotale.ToString.Length) * 5 + Spazio, 807)
 
             'imponibile netto più spese varie
-            SpeseV = TotalePagamento - ImpTot + CDbl(TextBox15.Text) * 1 + CDbl(TextBox16.Text) * 1 + CDbl(TextBox17.Text) * 1
+            SpeseV = TotalePagamento - ImpTot + If(TextBox15.Text = "", 0, CDbl(TextBox15.Text) * 1) + If(TextBox16.Text = "", 0, CDbl(TextBox16.Text) * 1) + If(TextBox17.Text = "", 0, CDbl(TextBox17.Text) * 1)
             Slocale = SpeseV.ToString.Substring(0, SpeseV.ToString.IndexOf(",") + 2)
             If UBound(Split(SpeseV, ",")) = 1 Then
                 If SpeseV.ToString.LastIndexOf(",") = SpeseV.ToString.Length - 2 Then
