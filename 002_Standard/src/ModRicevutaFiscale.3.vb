@@ -423,8 +423,8 @@ Partial Public Class ModRicevutaFiscale
             e.Graphics.DrawString(TOTIMP & Y, StileTesto, Brushes.Black, 90 - (Int(totimpB.ToString.Length) * 5) + (x), 807)
             Dim TotDaPag As Double
             ' Multiplying by 1 converts the text boxes to numbers through the current culture.
-            ' Empty or non-numeric text raises an error and jumps to Errore.
-            TotDaPag = TOTIMP - TOTIVA + (TextBox15.Text * (1)) + (TextBox16.Text * (1)) + (TextBox17.Text * (1))
+            ' An empty box counts as 0; non-numeric text raises an error and jumps to Errore.
+            TotDaPag = TOTIMP - TOTIVA + If(TextBox15.Text = "", 0, TextBox15.Text * (1)) + If(TextBox16.Text = "", 0, TextBox16.Text * (1)) + If(TextBox17.Text = "", 0, TextBox17.Text * (1))
 
             ntotdap = TotDaPag.ToString().Substring(0, ntotdap.ToString().IndexOf(",") + 2)
             If UBound(Split(TotDaPag, ","), 1) = 1 Then
