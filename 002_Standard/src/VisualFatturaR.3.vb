@@ -479,7 +479,7 @@ Partial Public Class VisualFatturaR
             e.Graphics.DrawString(TotSenzasconto & Tmp1, FontN, Brushes.Black, 90 - (Int(ScontoMerceStp.ToString.Length) * 5) + Appoggio, 807)
             '------------------------------------
 
-            Differenza = TotSenzasconto - TotImponibile + (CDbl(TextBox15.Text) * 1) + (CDbl(TextBox16.Text) * 1) + (CDbl(TextBox17.Text) * 1)
+            Differenza = TotSenzasconto - TotImponibile + If(TextBox15.Text = "", 0, CDbl(TextBox15.Text) * 1) + If(TextBox16.Text = "", 0, CDbl(TextBox16.Text) * 1) + If(TextBox17.Text = "", 0, CDbl(TextBox17.Text) * 1)
 
             ScontoMerceStp1 = Differenza.ToString.Substring(0, If(Differenza.ToString.IndexOf(",") < 0, Differenza.ToString.Length, Differenza.ToString.IndexOf(",") + 2))
 
