@@ -422,9 +422,9 @@ Partial Public Class zDelFatturaR
             'totale documento
             Dim TOTFORMATTATO12 As String = ""
             ' Total due is TOTALE - ITOTALE plus the three charges. For example, 122 - 100 + 2 + 0
-            ' + 0 = 24. CDbl reads the text in the current culture, and empty or non-numeric text
+            ' + 0 = 24. CDbl reads the text in the current culture; an empty box counts as 0, and non-numeric text
             ' raises an error that jumps to L0, so the totals after this point are not drawn.
-            TOTALEDOVUTO = TOTALE - ITOTALE + CDbl(TextBox15.Text) * 1 + CDbl(TextBox16.Text) * 1 + CDbl(TextBox17.Text) * 1
+            TOTALEDOVUTO = TOTALE - ITOTALE + If(TextBox15.Text = "", 0, CDbl(TextBox15.Text) * 1) + If(TextBox16.Text = "", 0, CDbl(TextBox16.Text) * 1) + If(TextBox17.Text = "", 0, CDbl(TextBox17.Text) * 1)
             TOTFORMATTATO12 = TOTALEDOVUTO.ToString.Substring(0, TOTALEDOVUTO.ToString.IndexOf(",") + 2)
             Dim vg() As String = Split(TOTALEDOVUTO, ",")
             If UBound(vg) = 1 Then
