@@ -462,9 +462,9 @@ Partial Public Class zDelOrdinazione
 
 
             e.Graphics.DrawString(CStr(TotaleIva & sc), font10, Brushes.Black, 90 - Int(TotImpone.ToString.Length) * 5 + spazi, 780 + 27)
-            ' CDbl reads the three charge boxes with the current culture. An empty or non-numeric
-            ' box throws, which jumps to L0. Example: 122 - 22 + 5 + 0 + 0 = 105.
-            ImportoTotale = (TotaleIva - ivatotale) + CDbl(TextBox15.Text) * 1 + CDbl(TextBox16.Text) * 1 + CDbl(TextBox17.Text) * 1
+            ' CDbl reads the three charge boxes with the current culture. An empty box counts as
+            ' 0; a non-numeric box throws, which jumps to L0. Example: 122 - 22 + 5 + 0 + 0 = 105.
+            ImportoTotale = (TotaleIva - ivatotale) + If(TextBox15.Text = "", 0, CDbl(TextBox15.Text) * 1) + If(TextBox16.Text = "", 0, CDbl(TextBox16.Text) * 1) + If(TextBox17.Text = "", 0, CDbl(TextBox17.Text) * 1)
 
             Testo2 = ImportoTotale.ToString().Substring(0, ImportoTotale.ToString.IndexOf(",") + 2)
 
