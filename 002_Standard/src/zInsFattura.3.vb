@@ -623,8 +623,8 @@ PrintDocument1.PrintPage
             Dim caddNum As Double
             ' The net amount is the taxable total minus the summed totImposta, plus the three
             ' deduction boxes: 1000 - 100 + 10 + 20 + 0 = 930. CDbl needs each box to hold a
-            ' number in the current culture, so an empty box raises an error and jumps to L0.
-            caddNum = (tot0 - impSpeseAgg) + CDbl(TextBox15.Text) * 1 + CDbl(TextBox16.Text) * 1 + CDbl(TextBox17.Text) * 1
+            ' number in the current culture or be empty (0); other text raises an error and jumps to L0.
+            caddNum = (tot0 - impSpeseAgg) + If(TextBox15.Text = "", 0, CDbl(TextBox15.Text) * 1) + If(TextBox16.Text = "", 0, CDbl(TextBox16.Text) * 1) + If(TextBox17.Text = "", 0, CDbl(TextBox17.Text) * 1)
             cadd = caddNum.ToString.Substring(0, caddNum.ToString.IndexOf(",") + 2)
             If UBound(Split(caddNum, ",")) = 1 Then
                 If caddNum.ToString.LastIndexOf(",") = caddNum.ToString.Length - 2 Then
