@@ -400,9 +400,9 @@ Partial Public Class zModFatturaR
                 X = 0 : Y = ",00"
             End If
             e.Graphics.DrawString(TOTTOT & Y, Font, Brushes.Black, 90 - (Int(K.ToString.Length) * 5) + X, 807)
-            ' CDbl on an empty or non-numeric box raises an error and jumps to L0. The page stops
+            ' An empty box counts as 0; CDbl on a non-numeric box raises an error and jumps to L0. The page stops
             ' there, and the paging fields are left as they were.
-            ImponibileStampa = (TOTTOT - Totale) + (CDbl(TextBox15.Text) * 1) + (CDbl(TextBox16.Text) * 1) + (CDbl(TextBox17.Text) * 1)
+            ImponibileStampa = (TOTTOT - Totale) + If(TextBox15.Text = "", 0, CDbl(TextBox15.Text) * 1) + If(TextBox16.Text = "", 0, CDbl(TextBox16.Text) * 1) + If(TextBox17.Text = "", 0, CDbl(TextBox17.Text) * 1)
             K1 = ImponibileStampa.ToString.Substring(0, ImponibileStampa.ToString.IndexOf(",") + 2)
 
             Dim NINIOS() As String = Split(ImponibileStampa, ",")
