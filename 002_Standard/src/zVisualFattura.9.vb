@@ -534,9 +534,9 @@ Partial Public Class zVisualFattura
             e.Graphics.DrawString(IMPONIBILE_TOTALE & ss, fontstampante2, Brushes.Black, 90 - (Int(T9.ToString.Length) * 5) + spaz, 807)
 
             Dim SUBTOTALE As Double
-            ' The three boxes must hold numbers. Empty or non-numeric text makes CDbl raise an
+            ' The three boxes must hold numbers. An empty box counts as 0; other text makes CDbl raise an
             ' error, which goes to n and ends this page.
-            SUBTOTALE = (CDbl(IMPONIBILE_TOTALE) - CDbl(TT)) + (CDbl(TextBox15.Text) * 1) + (CDbl(TextBox16.Text) * 1) + (CDbl(TextBox17.Text) * 1)
+            SUBTOTALE = (CDbl(IMPONIBILE_TOTALE) - CDbl(TT)) + If(TextBox15.Text = "", 0, CDbl(TextBox15.Text) * 1) + If(TextBox16.Text = "", 0, CDbl(TextBox16.Text) * 1) + If(TextBox17.Text = "", 0, CDbl(TextBox17.Text) * 1)
 
             Dim T12 As String = SUBTOTALE.ToString().Substring(0, SUBTOTALE.ToString().IndexOf(",") + 2)
 
