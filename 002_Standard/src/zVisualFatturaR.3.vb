@@ -474,9 +474,9 @@ Partial Public Class zVisualFatturaR
             End If
             e.Graphics.DrawString(TOTDOC & Docimporto, Font7, Brushes.Black, 90 - (Int(ImportoDoc.ToString.Length) * 5) + Cont, 807)
             ' The extra charges in TextBox15-17 are converted with CDbl in the current culture. An
-            ' empty or non-numeric box raises an error that jumps to Err_PrintDocument. For
+            ' empty box counts as 0; a non-numeric box raises an error that jumps to Err_PrintDocument. For
             ' example, 500 - 20 + 5 + 0 + 0 = 485.
-            Dim TOTALEDADOC As Double = TOTDOC - TV + CDbl(TextBox15.Text) * 1 + CDbl(TextBox16.Text) * 1 + CDbl(TextBox17.Text) * 1
+            Dim TOTALEDADOC As Double = TOTDOC - TV + If(TextBox15.Text = "", 0, CDbl(TextBox15.Text) * 1) + If(TextBox16.Text = "", 0, CDbl(TextBox16.Text) * 1) + If(TextBox17.Text = "", 0, CDbl(TextBox17.Text) * 1)
             DDOC = TOTALEDADOC.ToString.Substring(0, If(TOTALEDADOC.ToString.IndexOf(",") < 0, TOTALEDADOC.ToString.Length, TOTALEDADOC.ToString.IndexOf(",") + 2))
             If UBound(Split(TOTALEDADOC, ",")) = 1 Then
                 If TOTALEDADOC.ToString.LastIndexOf(",") = (TOTALEDADOC.ToString.Length - 2) Then
