@@ -467,8 +467,8 @@ Partial Public Class zVisualFatturaR
 
             Dim redd As Double
             ' Taxable total minus tBT, plus the three amounts typed in TextBox15 to TextBox17.
-            ' CDbl raises on empty or non-numeric text, which goes to Errore.
-            redd = (imp - tBT) + (CDbl(TextBox15.Text) * 1) + (CDbl(TextBox16.Text) * 1) + (CDbl(TextBox17.Text) * 1)
+            ' An empty box counts as 0; CDbl raises on non-numeric text, which goes to Errore.
+            redd = (imp - tBT) + If(TextBox15.Text = "", 0, CDbl(TextBox15.Text) * 1) + If(TextBox16.Text = "", 0, CDbl(TextBox16.Text) * 1) + If(TextBox17.Text = "", 0, CDbl(TextBox17.Text) * 1)
 
             Dim docum As Double
             situa2 = redd.ToString.Substring(0, redd.ToString.IndexOf(",") + 2)
