@@ -383,9 +383,9 @@ Partial Public Class zVisualOrdinazione
 
             e.Graphics.DrawString(TotImp & y, baseFont1, Brushes.Black, 90 - Int(TotImponibile.ToString.Length) * 5 + X, 807)
 
-            ' CDbl fails on an empty or non-numeric box. That jumps to Err_, and no further totals
+            ' An empty box counts as 0; CDbl fails on a non-numeric box. That jumps to Err_, and no further totals
             ' are printed.
-            Dim totSconto As Double = ((TotImp - TotaleGenerale) + (CDbl(TextBox15.Text) * 1) + (CDbl(TextBox16.Text) * 1) + (CDbl(TextBox17.Text) * 1))
+            Dim totSconto As Double = ((TotImp - TotaleGenerale) + If(TextBox15.Text = "", 0, CDbl(TextBox15.Text) * 1) + If(TextBox16.Text = "", 0, CDbl(TextBox16.Text) * 1) + If(TextBox17.Text = "", 0, CDbl(TextBox17.Text) * 1))
             DiffImponibile = totSconto.ToString.Substring(0, (DiffImponibile.ToString.IndexOf(",")) + 2)
             If UBound(Split(totSconto, ",")) = 1 Then
                 If DiffImponibile.LastIndexOf(",") = DiffImponibile.Length - 2 Then
