@@ -2,6 +2,7 @@ Imports System.Data.OleDb
 Public Class SchedaFornitore
     Dim objConnection As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Principale.TextBox5.Text & ";Persist Security Info=False")
     Private ID As Integer
+    Private contattoEliminato As Boolean
     Private Sub SchedaFornitore_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         AnagraficaFornitori.MdiParent = Principale
         AnagraficaFornitori.Show()
@@ -137,6 +138,8 @@ Err_Handler:
         If Err.Number <> 0 Then
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbNewLine & "Contattare il Fornitore del Software per segnalare l'errore.")
             IO.File.AppendAllText(Application.StartupPath & "\Error.log", Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Now.Hour & ":" & Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbNewLine)
+            If dr IsNot Nothing AndAlso Not dr.IsClosed Then dr.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
         Else
             Exit Sub
         End If
@@ -364,7 +367,7 @@ Err_Handler:
         Dim DataSelezionata As Date
         If (Date.TryParse(DataGridView2.Rows(DataGridView2.CurrentRow.Index).Cells(1).Value, DataOdierna)) Then
             DataSelezionata = DataGridView2.Rows(DataGridView2.CurrentRow.Index).Cells(1).Value
-            DataOdierna = DataSelezionata.Date.Month & "/" & DataSelezionata.Date.Day & "/" & DataSelezionata.Date.Year
+            DataOdierna = DataSelezionata.Date
         Else
             Dim tempdata As String
             tempdata = DataGridView2.Rows(DataGridView2.CurrentRow.Index).Cells(1).Value
@@ -459,11 +462,13 @@ Err_Handler:
 
     Private Sub Button6_Click(sender As Object, e As EventArgs) Handles Button6.Click
         delete()
+        If Not contattoEliminato Then Exit Sub
         Button7.Enabled = False
         cancellacontatto()
     End Sub
     Private Sub delete()
         On Error GoTo Err_Handler
+        contattoEliminato = False
         If MsgBox("Eliminare " & DataGridView2.Item(1, DataGridView2.CurrentRow.Index).Value & " " & DataGridView2.Item(2, DataGridView2.CurrentRow.Index).Value & " ?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
             If objConnection.State = ConnectionState.Closed Then
                 objConnection.Open()
@@ -471,11 +476,14 @@ Err_Handler:
             Dim mySelectQuery As String = "DELETE FROM ContattiFornitori WHERE ID = " & DataGridView2.Item(0, DataGridView2.CurrentRow.Index).Value & ""
             Dim command As New OleDb.OleDbCommand(mySelectQuery, objConnection)
             Dim da As OleDb.OleDbDataAdapter = command.ExecuteScalar()
+            contattoEliminato = True
             If objConnection.State = ConnectionState.Open Then
                 objConnection.Close()
             End If
             DataGridView2.Rows.Clear()
             riempistorico()
+        Else
+            Exit Sub
         End If
         If objConnection.State = ConnectionState.Closed Then
             objConnection.Open()
@@ -508,12 +516,15 @@ Err_Handler:
     End Sub
 
     Private Sub TextBox1_TextChanged(sender As Object, e As EventArgs) Handles TextBox1.TextChanged
-        TextBox1.Text = TextBox1.Text.TrimEnd(" ")
         If TextBox1.Text = "" Then
             Button2.Enabled = False
         Else
             Button2.Enabled = True
         End If
+    End Sub
+
+    Private Sub TextBox1_Leave(sender As Object, e As EventArgs) Handles TextBox1.Leave
+        TextBox1.Text = TextBox1.Text.TrimEnd(" ")
     End Sub
 
     Private Sub TextBox4_KeyPress(sender As Object, e As KeyPressEventArgs) Handles TextBox4.KeyPress
