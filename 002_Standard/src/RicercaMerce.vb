@@ -33,8 +33,8 @@ Public Class RicercaMerce
 
     Private Sub TextBox1_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox1.TextChanged
 
-        ' A non-digit character in a 12- or 13-character entry makes the check functions raise.
-        ' That jumps to L0, so the radio button and search button updates below are skipped.
+        ' A non-digit character in a 12- or 13-character entry makes the check functions return 0.
+        ' Any other error jumps to L0, so the radio button and search button updates below are skipped.
         On Error GoTo L0
 
         ' The two blocks below depend on each other. Each one shows "No Cod Bar" only when the
@@ -89,6 +89,7 @@ L0:
 
         If TextBox1.Text.Length = 12 Then
             For i = 1 To N
+                If TextBox1.Text.Chars(i - 1) < "0"c Or TextBox1.Text.Chars(i - 1) > "9"c Then Return 0
                 COD(i) = Int(TextBox1.Text.Chars(i - 1).ToString)
             Next
             A = COD(1) + COD(3) + COD(5) + COD(7) + COD(9) + COD(11)
@@ -130,6 +131,7 @@ L0:
 
         If TextBox1.Text.Length = 13 Then
             For i = 1 To N
+                If TextBox1.Text.Chars(i - 1) < "0"c Or TextBox1.Text.Chars(i - 1) > "9"c Then Return 0
                 COD(i) = Int(TextBox1.Text.Chars(i - 1).ToString)
             Next
             A = COD(1) + COD(3) + COD(5) + COD(7) + COD(9) + COD(11)
@@ -439,6 +441,8 @@ L0:
 
 L0:
         If Err.Number <> 0 Then
+            objConnection.Close()
+            objConnectionbis.Close()
             MsgBox("Unexpected error" & Err.Number.ToString + " in Form " & Me.Name.ToString + vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             System.IO.File.AppendAllText(Application.StartupPath & "\Error.log", DateTime.Now.Day.ToString + "/" + DateTime.Now.Month.ToString + "/" + DateTime.Now.Year.ToString + " Ora:" + CStr((DateTime.Now.Hour)) + ":" + CStr((DateTime.Now.Minute)) + " - Error Number: " + CStr((Err.Number)) + " Line:" + CStr((Err.Erl)) + " in Form " + Me.Name.ToString + " - Descrizione Tecnica: " & Err.Description & vbCrLf)
         Else
