@@ -35,6 +35,7 @@ Public Class StampaConformita
             PrintPreviewDialog1.Document.PrinterSettings.PrinterName = Principale.TextBox8.Text
         End If
         PrintPreviewDialog1.ShowDialog()
+        PrintPreviewDialog1.Dispose()
     End Sub
     Private Sub stampavisita()
         PrintPreviewDialog1 = New PrintPreviewDialog
@@ -43,6 +44,7 @@ Public Class StampaConformita
             PrintPreviewDialog1.Document.PrinterSettings.PrinterName = Principale.TextBox8.Text
         End If
         PrintPreviewDialog1.ShowDialog()
+        PrintPreviewDialog1.Dispose()
     End Sub
 
     Private Sub PrintDocument1_PrintPage(sender As Object, e As PrintPageEventArgs)
@@ -91,7 +93,9 @@ Public Class StampaConformita
             Dim percorso As String
             percorso = CType(d1.Item(10), String)
             If IO.File.Exists(percorso) = True Then
-                e.Graphics.DrawImage(Drawing.Image.FromFile(percorso), 20, 20, 150, 75)
+                Dim logo As Drawing.Image = Drawing.Image.FromFile(percorso)
+                e.Graphics.DrawImage(logo, 20, 20, 150, 75)
+                logo.Dispose()
 
                 alt = d1.Item(1).ToString()
                 e.Graphics.DrawString(alt, myfont1, Brushes.Black, 270, 35)
@@ -124,7 +128,7 @@ Public Class StampaConformita
         e.Graphics.DrawString(SchedaCliente.TextBox13.Text, myFont2, Brushes.Black, 390, 215)
         e.Graphics.DrawString(SchedaCliente.TextBox14.Text, myFont2, Brushes.Black, 530, 215)
         e.Graphics.DrawString(SchedaCliente.TextBox15.Text, myFont2, Brushes.Black, 570, 215)
-        e.Graphics.DrawString(SchedaCliente.TextBox16.Text.Substring(0, SchedaCliente.TextBox16.Text.Length - (SchedaCliente.TextBox16.Text.IndexOf("(") + 1)), myFont2, Brushes.Black, 610, 215)
+        e.Graphics.DrawString(SchedaCliente.TextBox16.Text.Split("("c)(0), myFont2, Brushes.Black, 610, 215)
         e.Graphics.DrawString(SchedaCliente.TextBox18.Text, myFont2, Brushes.Black, 680, 215)
 
         Dentro = "S"
@@ -151,12 +155,12 @@ Public Class StampaConformita
             e.Graphics.DrawString(dw.Item(6).ToString, myFont2, Brushes.Black, 580, 270)
             e.Graphics.DrawString(dw.Item(15).ToString, myFont2, Brushes.Black, 730, 313) 'lunghezza
 
-            Dentro = "D"
+            Dentro = If(dw.HasRows, "D", "S")
             dw.Close()
         End If
 
         sx = ""
-        If Not SchedaCliente.TextBox48.Text = "" Then
+        If Not SchedaCliente.TextBox48.Text = "" AndAlso IsNumeric(SchedaCliente.TextBox48.Text) Then
             occhiale = CInt(Int((SchedaCliente.TextBox48.Text)))
 
             q1 = "SELECT * FROM DettaglioLenteSX WHERE Lente=?"
@@ -222,7 +226,7 @@ Public Class StampaConformita
                 lt = 50
                 If rdr2.Item(6).ToString.Length > 50 Then
                     e.Graphics.DrawString(rdr2.Item(6).ToString.Substring(0, lt), myFont2, Brushes.Black, 420, 514)
-                    e.Graphics.DrawString(rdr2.Item(6).ToString.Substring(lt + 1, (rdr2.Item(6).ToString.Length - (lt + 1))), myFont2, Brushes.Black, 420, 528)
+                    e.Graphics.DrawString(rdr2.Item(6).ToString.Substring(lt), myFont2, Brushes.Black, 420, 528)
                 Else
                     e.Graphics.DrawString(rdr2.Item(6).ToString, myFont2, Brushes.Black, 420, 514)
                 End If
@@ -233,7 +237,7 @@ Public Class StampaConformita
                 lt = 50
                 If rdr2.Item(8).ToString.Length > 50 Then
                     e.Graphics.DrawString(rdr2.Item(8).ToString.Substring(0, lt), myFont2, Brushes.Black, 420, 559)
-                    e.Graphics.DrawString(rdr2.Item(8).ToString.Substring(lt + 1, (rdr2.Item(8).ToString.Length - (lt + 1))), myFont2, Brushes.Black, 420, 573)
+                    e.Graphics.DrawString(rdr2.Item(8).ToString.Substring(lt), myFont2, Brushes.Black, 420, 573)
                 Else
                     e.Graphics.DrawString(rdr2.Item(8).ToString, myFont2, Brushes.Black, 420, 559)
                 End If
@@ -247,7 +251,7 @@ Public Class StampaConformita
                     lt = 50
                     If rdr2.Item(11).ToString.Length > 50 Then
                         e.Graphics.DrawString(rdr2.Item(11).ToString.Substring(0, lt), myFont2, Brushes.Black, 420, 675)
-                        e.Graphics.DrawString(rdr2.Item(11).ToString.Substring(lt + 1, (rdr2.Item(11).ToString.Length - (lt + 1))), myFont2, Brushes.Black, 420, 689)
+                        e.Graphics.DrawString(rdr2.Item(11).ToString.Substring(lt), myFont2, Brushes.Black, 420, 689)
                     Else
                         e.Graphics.DrawString(rdr2.Item(11).ToString, myFont2, Brushes.Black, 420, 675)
                     End If
@@ -257,7 +261,7 @@ Public Class StampaConformita
                     lt = 50
                     If rdr2.Item(13).ToString.Length > 50 Then
                         e.Graphics.DrawString(rdr2.Item(13).ToString.Substring(0, lt), myFont2, Brushes.Black, 420, 723)
-                        e.Graphics.DrawString(rdr2.Item(13).ToString.Substring(lt + 1, (rdr2.Item(13).ToString.Length - (lt + 1))), myFont2, Brushes.Black, 420, 737)
+                        e.Graphics.DrawString(rdr2.Item(13).ToString.Substring(lt), myFont2, Brushes.Black, 420, 737)
                     Else
                         e.Graphics.DrawString(rdr2.Item(13).ToString, myFont2, Brushes.Black, 420, 723)
                     End If
@@ -321,6 +325,12 @@ Public Class StampaConformita
         If objConnection.State = ConnectionState.Open Then
             objConnection.Close()
         End If
+
+        myFont.Dispose()
+        myfont1.Dispose()
+        myfont2.Dispose()
+        myfont3.Dispose()
+        myfont4.Dispose()
 
     End Sub
 End Class
