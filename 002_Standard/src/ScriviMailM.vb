@@ -127,7 +127,7 @@ Public Class ScriviMailM
                         ' The loop runs for the row count from the earlier count query, so it
                         ' assumes the table holds the same rows when this second query reads them.
                         For t As Integer = 0 To Conta2 - 1
-                            dt3.Read()
+                            If Not dt3.Read() Then Exit For
                             ' Mail1 is preferred; Mail2 is used only when Mail1 is empty.
                             destinatario = dt3(0).ToString
                             If destinatario = "" Then
@@ -170,7 +170,7 @@ Public Class ScriviMailM
                         Dim dt3 As OleDbDataReader
                         dt3 = cmd3.ExecuteReader
                         For t As Integer = 0 To Conta2 - 1
-                            dt3.Read()
+                            If Not dt3.Read() Then Exit For
                             destinatario = dt3(0).ToString
                             If destinatario = "" Then
                                 destinatario = dt3(1).ToString
@@ -209,7 +209,7 @@ Public Class ScriviMailM
                         Dim dt3 As OleDbDataReader
                         dt3 = cmd3.ExecuteReader
                         For t As Integer = 0 To Conta2 - 1
-                            dt3.Read()
+                            If Not dt3.Read() Then Exit For
                             destinatario = dt3(0).ToString
                             If destinatario = "" Then
                                 destinatario = dt3(1).ToString
@@ -248,7 +248,7 @@ Public Class ScriviMailM
                         Dim dt3 As OleDbDataReader
                         dt3 = cmd3.ExecuteReader
                         For t As Integer = 0 To Conta2 - 1
-                            dt3.Read()
+                            If Not dt3.Read() Then Exit For
                             destinatario = dt3(0).ToString
                             If destinatario = "" Then
                                 destinatario = dt3(1).ToString
@@ -348,39 +348,43 @@ Public Class ScriviMailM
     Private Sub invia_messaggio(ByVal indirizzoDestinatario, ByVal indirizzoMittente, ByVal fileAllegato, ByVal mailOggetto, ByVal mailCorpo)
         'Codice per inviare messaggi
         Dim email As New System.Net.Mail.MailMessage()
-        email.From = New System.Net.Mail.MailAddress(indirizzoMittente)
-        email.To.Add(indirizzoDestinatario)
-        ' Typing in ComboBox1 is blocked, so its text is one of the three items. With no match the
-        ' message keeps its default priority.
-        Select Case ComboBox1.Text
-            Case "Alta"
-                email.Priority = System.Net.Mail.MailPriority.High
-            Case "Normale"
-                email.Priority = System.Net.Mail.MailPriority.Normal
-
-            Case "Bassa"
-                email.Priority = System.Net.Mail.MailPriority.Low
-        End Select
-        email.Subject = mailOggetto
-
-        email.Body = mailCorpo
-        ' An empty path means no attachment.
-        If fileAllegato <> "" Then
-            Dim at As New System.Net.Mail.Attachment(fileAllegato)
-            If IO.File.Exists(fileAllegato) Then
-                email.Attachments.Add(at)
-            End If
-        End If
-        Dim server As New System.Net.Mail.SmtpClient(SMTP)
-
-        ' Only failures of Send are caught and counted. The steps that build the message are
-        ' outside the Try.
+        Dim server As System.Net.Mail.SmtpClient = Nothing
+        ' Failures while building or sending the message are caught and counted.
         Try
+            email.From = New System.Net.Mail.MailAddress(indirizzoMittente)
+            email.To.Add(indirizzoDestinatario)
+            ' Typing in ComboBox1 is blocked, so its text is one of the three items. With no match the
+            ' message keeps its default priority.
+            Select Case ComboBox1.Text
+                Case "Alta"
+                    email.Priority = System.Net.Mail.MailPriority.High
+                Case "Normale"
+                    email.Priority = System.Net.Mail.MailPriority.Normal
+
+                Case "Bassa"
+                    email.Priority = System.Net.Mail.MailPriority.Low
+            End Select
+            email.Subject = mailOggetto
+
+            email.Body = mailCorpo
+            ' An empty path means no attachment.
+            If fileAllegato <> "" Then
+                If IO.File.Exists(fileAllegato) Then
+                    Dim at As New System.Net.Mail.Attachment(fileAllegato)
+                    email.Attachments.Add(at)
+                End If
+            End If
+            server = New System.Net.Mail.SmtpClient(SMTP)
+
             server.Send(email)
         Catch ex As Exception
             ImpossibileMail = ImpossibileMail + 1
             ' Failed addresses accumulate as " a@x; b@y;" and are shown in the final summary.
             DestimatariImpossibili = DestimatariImpossibili & " " & indirizzoDestinatario & ";"
+        Finally
+            email.Dispose()
+            Dim d As IDisposable = TryCast(server, IDisposable)
+            If d IsNot Nothing Then d.Dispose()
         End Try
 
     End Sub
@@ -438,9 +442,9 @@ Public Class ScriviMailM
     End Sub
 
     ''' <summary>
-    ''' inviamail runs on the worker thread started by Button1.
+    ''' The worker started by Button1 runs inviamail on the form's thread, since it reads and writes the controls.
     ''' </summary>
     Private Sub BackgroundWorker1_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker1.DoWork
-        inviamail()
+        Me.Invoke(New MethodInvoker(AddressOf inviamail))
     End Sub
 End Class
