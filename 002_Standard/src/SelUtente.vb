@@ -158,6 +158,9 @@ Public Class SelUtente
             Me.Close()
         End If
 Errore:
+        If objConnection.State <> ConnectionState.Closed Then
+            objConnection.Close()
+        End If
         If Err.Number Then
             MsgBox("Unexpected error" + Err.Number.ToString + " in Form " + Me.Name.ToString + vbCrLf + "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim sLogFile As String = System.Windows.Forms.Application.StartupPath & "\Error.log"
@@ -187,6 +190,7 @@ Errore:
         Dim lettore As OleDbDataReader
         Dim Giorno, Mese, NumRec As Integer
         Dim Messaggio As String = "Compleanni di oggi " + DateTime.Now.ToString.Substring(0, 10) + " :" & vbCr & vbCr
+        Dim Intestazione As Integer = Messaggio.Length
         If objConnection.State = ConnectionState.Closed Then
             objConnection.Open()
         End If
@@ -201,7 +205,8 @@ Errore:
             Dim oCmd As New OleDbCommand(sWhere, objConnection)
             Dim lettore2 As OleDbDataReader = oCmd.ExecuteReader
             For Item As Integer = 0 To NumRec - 1
-                lettore2.Read()
+                If Not lettore2.Read() Then Exit For
+                If IsDBNull(lettore2.Item(5)) Then Continue For
                 DataCompleanni = lettore2.Item(5)
                 Dim Y1 As String = DataCompleanni.Month.ToString & "/" & DataCompleanni.Day.ToString & "/" & DataCompleanni.Year.ToString
                 If DateTime.TryParse(Y1, Data) = True Then
@@ -211,7 +216,7 @@ Errore:
                     Giorno = DataCompleanni.Month
                     Mese = DataCompleanni.Day
                 End If
-                If Compiler.Month = Giorno And Compiler.Day = Mese Then
+                If Compiler.Month = DataCompleanni.Month And Compiler.Day = DataCompleanni.Day Then
                     If lettore2.Item(1).ToString.TrimEnd(" ").Length > 0 Then
                         Messaggio = Messaggio & "(" & lettore2.Item(1).ToString & ")" & lettore2.Item(2).ToString & " " & lettore2.Item(3).ToString & vbCr
                     Else
@@ -219,8 +224,9 @@ Errore:
                     End If
                 End If
             Next
+            Dim ConNomi As Boolean = Messaggio.Length > Intestazione
             Messaggio = Messaggio & vbCr & "Tanti Auguri anche da TORVALIO!"
-            If Messaggio.Length > 62 Then
+            If ConNomi Then
                 MsgBox(Messaggio, MsgBoxStyle.Information, "Avviso Compleanni")
             End If
             lettore2.Close()
