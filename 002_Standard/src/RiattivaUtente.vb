@@ -3,7 +3,7 @@ Imports System.Data.OleDb
 Imports System.IO
 Partial Public Class RiattivaUtente
     ''' <summary>
-    ''' memo(i) is the Utente ID shown at ListBox1 position i, for indexes 0 to 500.
+    ''' memo(i) is the Utente ID shown at ListBox1 position i; riempilista resizes it to the count.
     ''' </summary>
     Dim memo(500) As Integer
     ''' <summary>
@@ -49,6 +49,7 @@ Partial Public Class RiattivaUtente
         objreadercount = objcmdcount.ExecuteReader()
         objreadercount.Read()
         recordcont = objreadercount(0)
+        ReDim memo(recordcont)
 
         objreadercount.Close()
 
@@ -78,6 +79,8 @@ L0:
             Dim Filename = Application.StartupPath & "\Error.log"
 
             File.AppendAllText(Filename, Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " + Me.Name.ToString + " - Descrizione Tecnica: " & Err.Description & vbCrLf)
+            If objReader IsNot Nothing AndAlso Not objReader.IsClosed Then objReader.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
         End If
 
 
@@ -145,6 +148,8 @@ L0:
             Dim Filename = Application.StartupPath & "\Error.log"
 
             File.AppendAllText(Filename, Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " + Me.Name.ToString + " - Descrizione Tecnica: " & Err.Description & vbCrLf)
+            If objReader2 IsNot Nothing AndAlso Not objReader2.IsClosed Then objReader2.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
         End If
 
     End Sub
