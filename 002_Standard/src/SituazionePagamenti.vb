@@ -60,6 +60,7 @@ Public Class SituazionePagamenti
             Dim dr2 As OleDb.OleDbDataReader = cmd2.ExecuteReader()
             Dim start As Integer = 0
             Dim appoEuro As String
+            Try
             For i = start To Record - 1
                 dr2.Read()
                 ' Fields are read by position from SELECT *, so these ordinals depend on the
@@ -87,7 +88,10 @@ Public Class SituazionePagamenti
                     Next
                 End If
             Next
-            dr2.Close()
+            Finally
+                dr2.Close()
+                objConnection.Close()
+            End Try
         End If
         If objConnection.State = ConnectionState.Open Then objConnection.Close()
     End Sub
