@@ -23,6 +23,7 @@ Public Class StampaSchedaCliente
     Private Sub stampavisitabianca()
         ' A new preview dialog is built on each click, and it replaces the instance set up in the
         ' designer.
+        If PrintPreviewDialog1 IsNot Nothing Then PrintPreviewDialog1.Dispose()
         PrintPreviewDialog1 = New PrintPreviewDialog()
         PrintPreviewDialog1.Document = PrintDocument1
         ' An empty printer name leaves the system default printer in use.
@@ -64,6 +65,7 @@ Public Class StampaSchedaCliente
     Private Sub stampavisita()
 
 
+        If PrintPreviewDialog1 IsNot Nothing Then PrintPreviewDialog1.Dispose()
         PrintPreviewDialog1 = New PrintPreviewDialog()
         PrintPreviewDialog1.Document = PrintDocument2
         If Principale.TextBox8.Text <> "" Then
@@ -158,7 +160,9 @@ Public Class StampaSchedaCliente
             ' Column 10 holds a logo file path. The logo is drawn only if that file exists; the
             ' header text is the same in both branches.
             If File.Exists(tabella_anagrafica(10)) = True Then
-                e.Graphics.DrawImage(Image.FromFile(tabella_anagrafica(10)), 50, 20, 200, 100)
+                Dim logo As Image = Image.FromFile(tabella_anagrafica(10))
+                e.Graphics.DrawImage(logo, 50, 20, 200, 100)
+                logo.Dispose()
 
                 riga = tabella_anagrafica(1).ToString
                 e.Graphics.DrawString(riga, Testata_Font, Brushes.Black, 300, 35)
@@ -334,6 +338,14 @@ Public Class StampaSchedaCliente
 
         ' The connection is left closed after each page.
         If objConnection.State = ConnectionState.Open Then objConnection.Close()
+
+        Riparazione_Font.Dispose()
+        Testata_Font.Dispose()
+        Visite_Font.Dispose()
+        Titolo_Font.Dispose()
+        Lenti_Font_Piccolo.Dispose()
+        Lenti_Font.Dispose()
+        Lenti_Font_Molto_Piccolo.Dispose()
 
     End Sub
 
