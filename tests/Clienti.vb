@@ -678,7 +678,7 @@ Public Class Clienti
     End Function
 
     ' The PDFs that a print started by azione gives on the cups-pdf printer (stubs/print/setup).
-    Private Shared Function StampaInPDF(ByVal azione As Action, Optional ByVal quanti As Integer = 1) As String()
+    Friend Shared Function StampaInPDF(ByVal azione As Action, Optional ByVal quanti As Integer = 1) As String()
         Dim cartella As String = Path.Combine(Application.StartupPath, "Stampe")
         If Directory.Exists(cartella) Then Directory.Delete(cartella, True)
         EseguiStub("print", "setup", """" & cartella & """")
