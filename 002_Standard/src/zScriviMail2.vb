@@ -346,9 +346,9 @@ Public Class zScriviMail2
             'corpo in questo caso testo normale
         Else
             ' in questo caso c'è l'allegato
-            Dim allegato As New System.Net.Mail.Attachment(TextBox7.Text) ' percorso completo dell'allegato con il nome del file
             ' The attachment is added only if the chosen path still exists at send time.
             If System.IO.File.Exists(TextBox7.Text) Then
+                Dim allegato As New System.Net.Mail.Attachment(TextBox7.Text) ' percorso completo dell'allegato con il nome del file
                 Email.Attachments.Add(allegato)
             End If
         End If
@@ -357,7 +357,12 @@ Public Class zScriviMail2
         Dim Invio As New SmtpClient(SMTP)
 
         ' No port or credentials are set, so SmtpClient uses its defaults for this host.
-        Invio.Send(Email)
+        Try
+            Invio.Send(Email)
+        Finally
+            Invio.Dispose()
+            Email.Dispose()
+        End Try
 
     End Sub
 
