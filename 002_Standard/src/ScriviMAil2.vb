@@ -387,8 +387,8 @@ Public Class ScriviMail2
         ' An empty path means no attachment.
         If Me.TextBox7.Text <> "" Then
             Dim AllegatoMail As Attachment
-            AllegatoMail = New Attachment(Me.TextBox7.Text)
             If System.IO.File.Exists(Me.TextBox7.Text) Then
+                AllegatoMail = New Attachment(Me.TextBox7.Text)
                 Mail.Attachments.Add(AllegatoMail)
             End If
         End If
@@ -396,7 +396,12 @@ Public Class ScriviMail2
         ' Only the host is set, so the default SMTP port is used and no credentials are sent.
         Dim Spedizione As New SmtpClient(SMTP)
 
-        Spedizione.Send(Mail)
+        Try
+            Spedizione.Send(Mail)
+        Finally
+            Spedizione.Dispose()
+            Mail.Dispose()
+        End Try
 
     End Sub
 
