@@ -176,7 +176,7 @@ Partial Public Class DelFattura
         ' The paging counters live on the form and persist between PrintPage calls. Each page
         ' starts where the previous one ended. Middle pages take RigheAssegnatePerPagina lines;
         ' the last page takes whatever is left up to NumeroRighe.
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             STARTC = ENDC
             ENDC = NumeroRighe
         Else
@@ -264,7 +264,7 @@ Partial Public Class DelFattura
         Next
 
         '-----------------DETTAGLIO BOX IVA------------------------------'
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             Dim Tot1, Tot2, Tot3, Tot4, Iva1, Iva2, Iva3, Iva4, TotIva1, TotIva2, TotIva3, TotIva4, TotIva, TOTFATT As Double
             Dim strUni, strUni2, stringaIva2, stringa1, stringaIva3, stringa2, stringaIva4 As String
             Tot1 = 0
