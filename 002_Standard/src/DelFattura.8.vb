@@ -233,7 +233,7 @@ Partial Public Class DelFattura
         ' Each page prints the grid rows from STARTC up to ENDC - 1, 20 per page, and the last
         ' page stops at NumeroRighe. With 45 rows this gives 0-19, 20-39 and 40-44. The first page
         ' relies on ENDC being 0, as set by the reset at the end of the previous job.
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             STARTC = ENDC
             ENDC = NumeroRighe
         Else
@@ -296,7 +296,7 @@ Partial Public Class DelFattura
         Next
 
         ' The VAT breakdown and totals appear only on the last page.
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
 
             Dim ImponIva1 As Double = 0
             Dim ImponIva2 As Double = 0
