@@ -117,7 +117,7 @@ Partial Public Class DelFatturaR
         ' STARTC and ENDC mark the window of slots for this page, continuing from the previous
         ' page's ENDC. For example, with 25 slots per page and 60 slots in all, the pages cover
         ' 0-25, 25-50 and 50-60.
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             STARTC = ENDC
             ENDC = NumeroRighe
         Else
@@ -208,7 +208,7 @@ Partial Public Class DelFatturaR
             RigaI = RigaI + 1
         Next i
 
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             Dim Iva1 As Double = 0
             Dim Iva2 As Double = 0
             Dim Iva3 As Double = 0
