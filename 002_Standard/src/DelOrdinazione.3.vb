@@ -166,7 +166,7 @@ Partial Public Class DelOrdinazione
 
         ' Each page draws grid rows STARTC to ENDC - 1: 20 rows per page, and the last page runs
         ' up to NumeroRighe. With 45 rows the pages cover 0-19, 20-39 and 40-44.
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             STARTC = ENDC
             ENDC = NumeroRighe
         Else
@@ -217,7 +217,7 @@ Partial Public Class DelOrdinazione
         Next
 
         ' The VAT summary, charges and totals are printed only on the last page.
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
 
             Dim TOTASSIMPON1 As Double
 
