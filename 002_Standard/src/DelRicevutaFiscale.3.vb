@@ -113,7 +113,7 @@ Partial Class DelRicevutaFiscale
             e.Graphics.DrawString(Appoggio, DFont2, Brushes.Black, 40, 963)
         End If
 
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             ' Each page resumes at the row where the previous one stopped. Only the last page runs
             ' up to NumeroRighe; the others take RigheAssegnatePerPagina rows.
             STARTC = ENDC
@@ -213,7 +213,7 @@ Partial Class DelRicevutaFiscale
 
         Next
 
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             Dim VA4, T4, VA3, A4, A3, ST1, ST2, ST3, M3, ImponSomma, totfat, VA2, A2, VA1, A1, IVAImponibile As Double
             Dim ToT, PrzzZZZ As Object
             Dim TOTImp, TOTADD, APPINIZIO, APPfine, IMponibileiva, IVAT, IVAT4 As String
