@@ -122,7 +122,7 @@ Partial Public Class DelRicevutaFiscale
         ' This picks the window of grid rows for the page. A middle page advances ENDC by 20,
         ' while the last page ends at NumeroRighe. With 45 rows and 3 pages, the windows are 0-19,
         ' 20-39 and 40-44.
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             STARTC = ENDC
             ENDC = NumeroRighe
         Else
@@ -176,7 +176,7 @@ Partial Public Class DelRicevutaFiscale
         Next
 
 
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             Dim somma1 As Double = 0
             Dim somma3 As Double = 0
             Dim somma3F As Double = 0
