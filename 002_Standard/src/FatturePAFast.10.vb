@@ -170,7 +170,7 @@ Partial Public Class FatturePAFast
         End If
         '*****************************************************************************************************************
         '***************************************************************************************************************** Stampa scritte dell rigo in fattura
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             STARTC = ENDC
             ENDC = NumeroRighe 'Mi dice il totale delle righe da stampare
         Else
@@ -230,7 +230,7 @@ Partial Public Class FatturePAFast
                 RIGHEfatte = i1 + 1
             End If
         Next
-        If NumPagParziale = NumPagine Then  ' Righe riepiloghi Aliquote x Pagina
+        If NumPagParziale >= NumPagine Then  ' Righe riepiloghi Aliquote x Pagina
 
             Dim stotdata As String
             Dim fivato3 As Double = 0
