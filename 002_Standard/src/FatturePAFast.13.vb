@@ -153,7 +153,7 @@ Partial Public Class FatturePAFast
             Vuscita = "Accredito Bancario"
             e.Graphics.DrawString(Vuscita, ArialNormale10a, System.Drawing.Brushes.Black, 40, 240)
         End If
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             STARTC = ENDC
             ENDC = NumeroRighe
         Else
@@ -249,7 +249,7 @@ Partial Public Class FatturePAFast
             End If
             RigaI += 1
         Next
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             Dim Impo1 As Double 'Imponibile aliquota IVA 1
             Dim Impo2 As Double 'Imponibile aliquota IVA 2
             Dim Impo3 As Double 'Imponibile aliquota IVA 3
