@@ -134,7 +134,7 @@ Partial Public Class InsDDT
         ' handler, so they carry state from one PrintPage call to the next. Each page takes the
         ' next 20 grid rows, and the last page runs up to NumeroRighe. With 45 rows and 3 pages,
         ' the pages print rows 0-19, 20-39 and 40-44.
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             STARTC = ENDC
             ENDC = NumeroRighe
 
@@ -177,7 +177,7 @@ Partial Public Class InsDDT
             End If
         Next
 
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
 
             '   tabella dell'iva : dati + footer
 
