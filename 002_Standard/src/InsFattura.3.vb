@@ -184,7 +184,7 @@ Partial Public Class InsFattura
         ' starts where the last one stopped. Middle pages advance by RigheAssegnatePerPagina. The
         ' last page runs up to NumeroRighe, which counts printed lines (a wrapped description
         ' counts more than once), not grid rows.
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             STARTC = ENDC
             ENDC = NumeroRighe
         Else
@@ -281,7 +281,7 @@ Partial Public Class InsFattura
             End If
             RigaI = RigaI + 1
         Next
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             Dim ImponibileRiga1 As Double = 0
             Dim ImponibileRiga2 As Double = 0
             Dim ImponibileRiga3 As Double = 0
