@@ -208,7 +208,7 @@ Partial Public Class InsFattura
 
         ' Each page takes the next 20 grid rows. On the last page ENDC becomes NumeroRighe, so the
         ' summary block below fires on the final row.
-        If NumPagParziale <> NumPagine Then
+        If NumPagParziale < NumPagine Then
             STARTC = ENDC
             ENDC = ENDC + 20
         Else
@@ -254,7 +254,7 @@ Partial Public Class InsFattura
 
         Next
 
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
 
             Dim tot10 As Double = 0 : Dim tot20 As Double = 0 : Dim tot30 As Double = 0 : Dim tot40 As Double = 0
             Dim piva1 As Double = 0 : Dim piva2 As Double = 0 : Dim piva3 As Double = 0 : Dim piva4 As Double = 0
