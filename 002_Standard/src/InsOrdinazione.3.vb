@@ -114,7 +114,7 @@ Partial Public Class InsOrdinazione
         ' Each page continues from where the previous one stopped. Every page but the last takes
         ' 20 rows, and the last runs to NumeroRighe. With 45 rows the ranges are 0-19, 20-39 and
         ' 40-44.
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             STARTC = ENDC
             ENDC = NumeroRighe
         Else
@@ -157,7 +157,7 @@ Partial Public Class InsOrdinazione
             End If
         Next
 
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             Dim ImpAppoggio1, ImptotAppIVA2, ImptotAppIVA3, ImptotAppIVA4 As Double
             Dim totBollo, totImptotAppIVA2BO, totImptotAppIVA3BO, totImptotAppIVA4BO As Double
             Dim TotMerce, TotImpBO As Double
