@@ -138,7 +138,7 @@ Partial Public Class InsPreventivo
         'Qui devo capire quante pagine Totali andrò a stampare e quali sono
         'Qui devo incrementare STARTC e ENDC in base alla pagina da stampare
 
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             ' STARTC and ENDC carry over between PrintPage calls. Each page starts where the
             ' previous one ended. A middle page always takes 20 rows, and only the last page runs
             ' up to NumeroRighe. ENDC must be 0 before page 1 for the first row to be 0.
@@ -187,7 +187,7 @@ Partial Public Class InsPreventivo
             End If
         Next
         '**************STAMPA PIEDE PREVENTIVO *************************************************************************
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             Dim VTotIVA1 As Double
             Dim VTotIVA2 As Double
             Dim VTotIVA3 As Double
