@@ -116,7 +116,7 @@ Partial Public Class InsRicevutaFiscale
         ' and only the last page stops at NumeroRighe. With 45 rows and three pages this gives
         ' rows 0-19, 20-39 and 40-44. The first page needs ENDC = 0 and NumPagParziale = 1, which
         ' are the values the reset after the totals leaves behind.
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             STARTC = ENDC
             ENDC = NumeroRighe
         Else
@@ -166,7 +166,7 @@ Partial Public Class InsRicevutaFiscale
 
         '########################## TOTALE #####################################
 
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
 
             Dim tot As Double
             Dim tot10 As Double
