@@ -151,7 +151,7 @@ Partial Public Class InsRicevutaFiscale
 
         ' This page covers printed lines STARTC to ENDC − 1. ENDC carries over from the previous
         ' page, and the last page runs to NumeroRighe.
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             STARTC = ENDC
             ENDC = NumeroRighe
         Else
@@ -251,7 +251,7 @@ Partial Public Class InsRicevutaFiscale
         Next
 
 
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             TotaleIva1 = 0
             TotaleIva2 = 0
             TotaleIva3 = 0
