@@ -235,7 +235,7 @@ ANCORA:
         End If
         ' Every page but the last takes 28 rows, and the last takes what remains up to
         ' NumeroRighe.
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             STARTC = ENDC
             ENDC = NumeroRighe
         Else
@@ -266,7 +266,7 @@ STOP1:
 
         ' On the last page the paging state is reset, so printing from the preview, which renders
         ' the document again, starts from page 1.
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             e.HasMorePages = False
             STARTC = 0
             ENDC = 0
