@@ -160,7 +160,7 @@ Partial Public Class ModDDT
 
         ' Every page but the last takes the next 20 rows, and the last takes whatever is left
         ' up to NumeroRighe. With 45 rows the pages cover rows 0-19, 20-39 and 40-44.
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             STARTC = ENDC
             ENDC = NumeroRighe
         Else
@@ -211,7 +211,7 @@ Partial Public Class ModDDT
             End If
         Next
 
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
 
             Esente = 0
             quattro = 0
