@@ -208,7 +208,7 @@ Partial Public Class ModFattura
         End If
 
         'Print Descrizione Prodotti
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             ' The row window continues from the previous page. Every page but the last takes the
             ' next 20 rows after the point where the previous page ended, and the last page runs
             ' to NumeroRighe. With 45 rows the pages hold rows 0–19, 20–39 and 40–44.
@@ -286,7 +286,7 @@ Partial Public Class ModFattura
         Dim IVAPstr As String
         Dim Imponibile As Object
 
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             IVA1tot = 0 : IVA2tot = 0 : IVA3tot = 0 : IVA4tot = 0
             TotC1 = 0 : TotC2 = 0 : TotC3 = 0 : TotC4 = 0
             Tot = 0 : TotF1 = 0 : TotF2 = 0 : TotF3 = 0 : TotF4 = 0
