@@ -216,7 +216,7 @@ Partial Public Class ModFattura
         'STARTC iniziale da cui si parte
         'ENDC finale che si raggiunge
 
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             'siamo all'ultima pagina (totale o parziale)
             STARTC = ENDC
             ENDC = NumeroRighe
@@ -324,7 +324,7 @@ Partial Public Class ModFattura
             RigaI = RigaI + 1
         Next
 
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
 
             Dim TOTIVA1 As Double = 0
             Dim TOTIVA2 As Double = 0
