@@ -107,7 +107,7 @@ Partial Public Class ModFatturaR
         ' Row windows carry over between calls through form fields. STARTC takes the previous
         ' ENDC, other pages add 20, and the last page runs to NumeroRighe. With 45 rows this gives
         ' 0-19, 20-39 and 40-44.
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             STARTC = ENDC
             ENDC = NumeroRighe
         Else
@@ -148,7 +148,7 @@ Partial Public Class ModFatturaR
         Next
 
         ' Totals and the rate breakdown are printed only on the last page.
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             Dim importo20 As Double = 0
             Dim importo10 As Double = 0
             Dim importo4 As Double = 0
