@@ -153,7 +153,7 @@ Partial Public Class ModFatturaR
         If ComboBox6.Visible = True Then
         End If
 
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             STARTC = ENDC
             ENDC = NumeroRighe
         Else
@@ -244,7 +244,7 @@ Partial Public Class ModFatturaR
         Next
 
 
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
 
 
             ' dati fiscali
