@@ -126,7 +126,7 @@ Partial Public Class ModPreventivo
         End If
 
         '----------------scrittura dati nella stampa-------------
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             ' STARTC always continues from the previous ENDC. Other pages take 20 rows and the
             ' last page takes the rest. With 45 rows and 3 pages the pages cover rows 0-19, 20-39
             ' and 40-44.
@@ -183,7 +183,7 @@ Partial Public Class ModPreventivo
 
         '-----------------------------------RIEPILOGO---------------------
         'faccio riepilogo solo all'ultima pagina
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             Dim TotImp1 As Double = 0
             Dim TotImp2 As Double = 0
             Dim TotImp3 As Double = 0
