@@ -178,7 +178,7 @@ Partial Public Class ModRicevutaFiscale
 
         '******
         'VARIABILI PER LE PAGINE PARZIALI
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             STARTC = ENDC
             ENDC = NumeroRighe
         Else
@@ -230,7 +230,7 @@ Partial Public Class ModRicevutaFiscale
         'FINE ELENCO VOCI
 
 
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             'ELENCO ALIQUOTE IVA
             iva1 = 0
             iva2 = 0
