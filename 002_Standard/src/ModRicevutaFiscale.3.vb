@@ -6,7 +6,7 @@ Partial Public Class ModRicevutaFiscale
     ''' <summary>
     ''' Draws one page per call. Page state lives in form fields (STARTC, ENDC, NumPagParziale,
     ''' NumPagine, RigaI, RIGHEfatte, NumeroRighe) between calls. Totals are drawn only when
-    ''' NumPagParziale equals NumPagine.
+    ''' NumPagParziale reaches NumPagine.
     ''' </summary>
     Private Sub PrintDocument1_PrintPage(ByVal sender As System.Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument1.PrintPage
         ' Until the handler switch below, errors while opening the connection or drawing the
@@ -113,7 +113,7 @@ Partial Public Class ModRicevutaFiscale
 
         ' STARTC to ENDC-1 is this page's slot range, kept in form fields between calls. Example:
         ' 45 slots at 20 per page give 0-19, 20-39 and, on the last page, 40-44.
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             STARTC = ENDC
             ENDC = NumeroRighe
         Else
@@ -203,7 +203,7 @@ Partial Public Class ModRicevutaFiscale
         Next
 
 
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             Dim X1, X2, X3, X4 As Double
             Dim I1, I2, I3, I4, TOTIVA As Double
             Dim TOTIMP As Object
