@@ -284,7 +284,7 @@ FNDNP:  myStr = "SELECT count(*) FROM VolantiniTot WHERE Protocollo=?"
 
         ' Each page takes the next RigheAssegnatePerPagina rows, and the last page runs to
         ' NumeroRighe. With 7 rows at 3 per page the ranges are 0-3, 3-6 and 6-7.
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             STARTC = ENDC
             ENDC = NumeroRighe
         Else
@@ -425,7 +425,7 @@ FNDNP:  myStr = "SELECT count(*) FROM VolantiniTot WHERE Protocollo=?"
         ' After the last page all paging state goes back to its starting values, so a new print
         ' from the preview dialog starts at row 0. NumPagine is recomputed for 3 rows per page,
         ' the layout this handler draws.
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             e.HasMorePages = False
             STARTC = 0
             ENDC = 0
