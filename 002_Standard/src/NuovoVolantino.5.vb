@@ -108,7 +108,7 @@ Partial Public Class NuovoVolantino
         ' STARTC, ENDC, NumPagParziale and RIGHEfatte live outside this handler and carry the
         ' position from one page to the next. The last page runs to NumeroRighe instead of a full
         ' page.
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             STARTC = ENDC
             ENDC = NumeroRighe
         Else
@@ -244,7 +244,7 @@ Partial Public Class NuovoVolantino
 
         End If
 
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             e.HasMorePages = False
             STARTC = 0
             ENDC = 0
@@ -348,7 +348,7 @@ Partial Public Class NuovoVolantino
 
         End If
 
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             STARTC = ENDC
             ENDC = NumeroRighe
         Else
@@ -564,7 +564,7 @@ Partial Public Class NuovoVolantino
 
         End If
 
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             e.HasMorePages = False
             STARTC = 0
             ENDC = 0
