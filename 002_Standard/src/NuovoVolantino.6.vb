@@ -249,7 +249,7 @@ Partial Public Class NuovoVolantino
             objConnection.Close()
         End If
         '_______________________________________
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             STARTC = ENDC
             ENDC = NumeroRighe
         Else
@@ -315,7 +315,7 @@ Partial Public Class NuovoVolantino
 
         ' After the last page, the paging fields are reset so a later print job starts again from
         ' row 0 and page 1.
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             e.HasMorePages = False
             STARTC = 0
             ENDC = 0
