@@ -122,7 +122,7 @@ Partial Public Class RevOrdinazione
         ' Pages before the last take the next 20 rows, and the last page takes whatever is left.
         ' With 45 rows the pages cover rows 0-19, 20-39 and 40-44. Each page starts at the
         ' previous ENDC, so the fields must carry over between calls.
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             STARTC = ENDC
             ENDC = NumeroRighe
         Else
@@ -168,7 +168,7 @@ Partial Public Class RevOrdinazione
 
         Next
 
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
 
             Dim PBIVA4 As Double
             Dim StringgioneIVA4 As String
