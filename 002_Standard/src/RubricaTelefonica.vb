@@ -484,7 +484,7 @@ Gestione: If Err.Number <> 0 Then
 
         On Error GoTo Gestione
         ' The last page ends at NumeroRighe. Every other page takes the next 30 rows.
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             STARTC = ENDC
             ENDC = NumeroRighe
         Else
@@ -590,7 +590,7 @@ Gestione: If Err.Number <> 0 Then
         Next
         ' On the last page every counter goes back to its start. The preview dialog's own print
         ' button raises PrintPage again from row 0, and so does the next preview.
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             e.HasMorePages = 0
             STARTC = 0
             ENDC = 0
