@@ -98,7 +98,7 @@ Public Class StoricoListaVendite
         ' STARTC and ENDC carry over between PrintPage calls. Each page starts where the last
         ' ended and takes SRighe rows, and the last page takes the rest up to NumeroRighe.
         ' Example: 45 rows print as 0-19, 20-39 and 40-44.
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             STARTC = ENDC
             ENDC = NumeroRighe
         Else
@@ -134,7 +134,7 @@ Public Class StoricoListaVendite
 
         ' On the last page all paging state is reset, so a second rendering of the same document,
         ' as when printing from the preview, starts again from row 0 and page 1.
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             Dim SOMMASCOMPLESSIVO As Double = 0
             Dim VAL_PESATURA As Double = 0.01
             Dim TOT_PESATO As Integer = 0
