@@ -243,7 +243,7 @@ Partial Public Class Vendita
         testostampanome = (NumPagParziale & "/" & NumPagine)
 
         ' The last page ends at the real row count, while earlier pages advance by SRighe rows.
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             STARTC = ENDC
             ENDC = NumeroRighe
         Else
@@ -270,7 +270,7 @@ Partial Public Class Vendita
             End If
         Next k
 
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             Dim tot As Double
             tot = 0
 
