@@ -154,7 +154,7 @@ Partial Public Class VisualDDT
         Dim y As String
         Dim i As Integer
         'Disegna Linee
-        If (NumPagParziale = NumPagine) Then
+        If (NumPagParziale >= NumPagine) Then
             STARTC = ENDC
             ENDC = NumeroRighe
         Else
@@ -198,7 +198,7 @@ Partial Public Class VisualDDT
 
         Dim str As String
 
-        If (NumPagParziale = NumPagine) Then
+        If (NumPagParziale >= NumPagine) Then
 
             Dim IMPONIBILEesente As Double = 0
             Dim CODICEIVA4 As Double = 0
