@@ -138,7 +138,7 @@ Partial Public Class VisualFatturaR
         If ComboBox6.Visible = True Then
         End If
         '-----------------------------------
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             ' The previous page's end becomes this page's start. Other pages advance by
             ' RigheAssegnatePerPagina, for example 20 to 40. The last page runs to NumeroRighe.
             STARTC = ENDC
@@ -233,7 +233,7 @@ Partial Public Class VisualFatturaR
         Next
         '-----------------
         '-------------- TOTALI --------------
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             Dim DiscVal As Double = 0, DiscVal1 As Double = 0, DiscVal2 As Double = 0, DiscVal3 As Double = 0
             Dim DiscPercVal As Double = 0, DiscPercVal1 As Double = 0, DiscPercVal2 As Double = 0, DiscPercVal3 As Double = 0
             Dim DiscImporto, DiscImporto1, DiscImporto2, DiscImporto3 As String
