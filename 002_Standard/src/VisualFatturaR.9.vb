@@ -138,7 +138,7 @@ Partial Public Class VisualFatturaR
 
         ' Each call draws one page, holding rows STARTC to ENDC-1: a full 20 on earlier pages and
         ' the remainder on the last. With 45 rows the pages hold rows 0-19, 20-39 and 40-44.
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             STARTC = ENDC
             ENDC = NumeroRighe
         Else
@@ -187,7 +187,7 @@ Partial Public Class VisualFatturaR
                 RIGHEfatte = I1 + 1
             End If
         Next
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             Dim oKFIVA1, oKFIVA2, oKFIVA3, oKFIVA4, TotIVA1, TotIVA2, TotIVA3, TotIVA4, Netto1, Netto2, Netto3, Netto4, TotNetto As Double
             Dim StampaChar As String
             Dim TotaleImballo As Object
