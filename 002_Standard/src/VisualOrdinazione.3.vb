@@ -141,7 +141,7 @@ Partial Public Class VisualOrdinazione
         End If
 
         'Messo-Fine-----------------------------------
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             ' Rows are paged 20 at a time, and ENDC is an exclusive end carried over from the
             ' previous page. On the last page the slice runs to NumeroRighe. For example, 45 rows
             ' print as 0-19, 20-39 and 40-44.
@@ -192,7 +192,7 @@ Partial Public Class VisualOrdinazione
             End If
         Next
 
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
 
             Dim importovatC1, importovatC2, importovatC3, importovatC4 As Double
             Dim ImponibileComt1, ImponibileComt2, ImponibileComt3, ImponibileComt4 As Double
