@@ -115,7 +115,7 @@ Partial Public Class VisualPreventivo
         End If
 
         'se sono all'ultima pagina aggiorno le variabili altrimenti non le tocco
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             ' STARTC and ENDC keep their values between PrintPage calls, so each call carries on
             ' from where the last page stopped. With 45 rows the pages cover rows 0-19, 20-39 and
             ' 40-44.
@@ -189,7 +189,7 @@ Partial Public Class VisualPreventivo
         Dim TOTVadaM2 As String = ""
         Dim TOT1 As String
         ' Totals and the rate breakdown are drawn only on the last page.
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             Dim convalori1 As String = ""
             For moltp As Integer = 0 To DataGridView1.RowCount - 1
                 Select Case DataGridView1.Rows(moltp).Cells(6).Value.ToString
