@@ -136,7 +136,7 @@ Partial Public Class VisualRicevutaFiscale
         'End Piede Pagina Aliquote iva
         '---------------------------
         'Start stampa prodotti 
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             STARTC = ENDC
             'dimeinsione ultimo foglio
             ENDC = NumeroRighe
@@ -188,7 +188,7 @@ Partial Public Class VisualRicevutaFiscale
         'End stampa prodotti 
         '---------------------------
         'Start  Pie' Pagina Imponibile iva
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             somma20 = 0
             somma1 = 0
             somma2 = 0
