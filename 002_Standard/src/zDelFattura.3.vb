@@ -183,7 +183,7 @@ Partial Public Class zDelFattura
 
         ' STARTC and ENDC frame this page's slots, starting where the last page stopped. With 30
         ' slots per page and 70 slots in all, the pages cover 0-30, 30-60 and 60-70.
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             STARTC = ENDC
             ENDC = NumeroRighe
         Else
@@ -283,7 +283,7 @@ Partial Public Class zDelFattura
         Next
 
 
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             'dichiara le variabili in prgetto per partire da 0
             'imponibile
             Dim I4 As Double = 0
