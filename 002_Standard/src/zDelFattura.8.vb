@@ -188,7 +188,7 @@ Partial Public Class zDelFattura
 
         'contenuto fattura
 
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             ' Each page resumes at the row where the previous page stopped. STARTC, ENDC,
             ' RIGHEfatte and NumPagParziale are form fields, so they carry over between PrintPage
             ' calls.
@@ -249,7 +249,7 @@ Partial Public Class zDelFattura
 
         Next
 
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             'mostro i dati finali
 
             Dim Iva4 As Double = 0
