@@ -131,7 +131,7 @@ Partial Public Class zDelFatturaR
 
         ' Each page covers the line slots STARTC to ENDC - 1. A middle page advances by
         ' RigheAssegnatePerPagina. The last page runs to NumeroRighe.
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             STARTC = ENDC
             ENDC = NumeroRighe
         Else
@@ -221,7 +221,7 @@ Partial Public Class zDelFatturaR
         Next
 
         ' CALCOLO TOTALI    *********************************************
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
 
             Dim FP1, FP2, FP3, FP4 As Double
             Dim RIGHEFATTURATE As Double
