@@ -133,7 +133,7 @@ Partial Public Class zDelOrdinazione
         ' Each page prints the rows from STARTC up to ENDC - 1, and STARTC takes over the previous
         ' page's ENDC. Pages before the last take 20 rows. The last page runs to NumeroRighe. With
         ' 45 rows over 3 pages this gives rows 0-19, 20-39 and 40-44.
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             STARTC = ENDC
             ENDC = NumeroRighe
         Else
@@ -194,7 +194,7 @@ Partial Public Class zDelOrdinazione
             End If
         Next
 
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
 
 
             Dim Totale40x As Double = 0
