@@ -173,7 +173,7 @@ Partial Public Class zDelRicevutaFiscale
         '**************************************************************************
         '*** Stampa del Corpo della fattura
         '**************************************************************************
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             STARTC = ENDC
             ENDC = NumeroRighe
         Else
@@ -294,7 +294,7 @@ Partial Public Class zDelRicevutaFiscale
 
         'PIE PAGINA
         'AZZERO DATI IVA
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
 
 
             ' The VAT breakdown and the totals are printed on the last page only.
