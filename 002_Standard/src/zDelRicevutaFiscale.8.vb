@@ -149,7 +149,7 @@ Partial Public Class zDelRicevutaFiscale
 
         '=========Fine Intestazione=========
 
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             ' STARTC and ENDC carry over between PrintPage calls. Each page starts where the
             ' previous one ended and takes 20 more rows, while the last page runs up to
             ' NumeroRighe.
@@ -197,7 +197,7 @@ Partial Public Class zDelRicevutaFiscale
             End If
 
         Next
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
 
 
             sispediva = 0
