@@ -118,7 +118,7 @@ Partial Public Class zInsDDT
         'inserisco le righe del documento
 
 
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             'ultima pagina del documento
             STARTC = ENDC
             ' The last page takes whatever rows remain. With 45 rows the pages cover 0-19, 20-39
@@ -179,7 +179,7 @@ Partial Public Class zInsDDT
         Next
 
         ' scrivo l'a capo della pagina
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
 
 
             Dim TotaleED As Double = 0
