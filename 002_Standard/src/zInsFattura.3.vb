@@ -238,7 +238,7 @@ PrintDocument1.PrintPage
         ' STARTC, ENDC, NumPagParziale, NumPagine, NumeroRighe, RIGHEfatte and RigaI live outside
         ' this handler and carry state from one page to the next. Each page takes the next
         ' RigheAssegnatePerPagina print lines, and the last page runs to NumeroRighe.
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             STARTC = ENDC
             ENDC = NumeroRighe
         Else
@@ -351,7 +351,7 @@ PrintDocument1.PrintPage
             RigaI = RigaI + 1
         Next
 
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
 
             Dim imponib1, imponib2, imponib3, imponib4, iva1, iva2, iva3, iva4, impSpeseAgg As Double
             Dim cadd As String
