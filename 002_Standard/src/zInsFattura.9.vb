@@ -183,7 +183,7 @@ Partial Public Class zInsFattura
         End If
 
         'REALIZZAZIONE FATTURA
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             ' ENDC still holds the end of the previous page, so it becomes this page's start. The
             ' last page runs to NumeroRighe, and every other page takes exactly 20 rows.
             STARTC = ENDC
@@ -236,7 +236,7 @@ Partial Public Class zInsFattura
 
         ' Only the last page gets the VAT breakdown and totals. Every other page requests another
         ' page.
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             Dim TOTALEIVA1 As Double = 0
             Dim TOTALEIVA2 As Double = 0
             Dim TOTALEIVA3 As Double = 0
