@@ -135,7 +135,7 @@ Partial Public Class zInsOrdinazione
         End If
 
         '''STAMPA RIGHE
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             ' The first page needs STARTC, ENDC and NumPagParziale already set (they are reset at
             ' the end of each print). Each page takes the next 20 rows, and the last page runs to
             ' NumeroRighe. With 45 rows and 3 pages, this gives rows 0-19, 20-39 and 40-44.
@@ -180,7 +180,7 @@ Partial Public Class zInsOrdinazione
         Next
 
         'IVE
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
 
             Dim Tot0, Tot1, Tot2, Tot3, Airiport, Airiport1, Airiport2, Airiport3, ImportoSconto, Sp, Sp1, Sp2, Sp3, Ttot, TotaleIva As Double
             Dim StringaTot0, StringaTot1, StringaIva1, StringaTot2, StringaIva2, StringaTot3, StringaIva3, StringaSconto, TOTALEstringa, StringaNetto, StringaIva As String
