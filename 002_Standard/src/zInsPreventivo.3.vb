@@ -173,7 +173,7 @@ Partial Public Class zInsPreventivo
 
         ' Every page except the last takes the next 20 rows, and the last page takes the
         ' remainder. With 45 rows and NumPagine = 3, the pages print rows 0-19, 20-39 and 40-44.
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             STARTC = ENDC
             ENDC = NumeroRighe
         Else
@@ -225,7 +225,7 @@ Partial Public Class zInsPreventivo
 
         Next
 
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
 
             TotServ1 = 0
             TotServ2 = 0
