@@ -157,7 +157,7 @@ Partial Public Class zInsRicevutaFiscale
 
         ' STARTC takes over the previous page's ENDC (0 after the reset below). Pages before the
         ' last take RigheAssegnatePerPagina slots, and the last page runs up to NumeroRighe.
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             STARTC = ENDC
             ENDC = NumeroRighe
         Else
@@ -248,7 +248,7 @@ Partial Public Class zInsRicevutaFiscale
 
 
         ' The rate breakdown, totals and discounts appear only on the last page.
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
 
             c = 0
             a = 0
