@@ -129,7 +129,7 @@ Partial Public Class zInsRicevutaFiscale
         ' The handler keeps its place in form-level fields. Rows STARTC to ENDC - 1 go on this
         ' page, 20 to a page, and the last page takes whatever is left up to NumeroRighe. With 45
         ' rows the pages hold rows 0-19, 20-39 and 40-44.
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             STARTC = ENDC
             ENDC = NumeroRighe
         Else
@@ -171,7 +171,7 @@ Partial Public Class zInsRicevutaFiscale
             End If
         Next
 
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
 
 
             Dim Iva, Iva2, Iva3, Iva4, importo1, importo2, importo3, importo4 As Double
