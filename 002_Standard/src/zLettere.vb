@@ -248,7 +248,7 @@ Public Class zLettere
 
         ' STARTC and ENDC carry over between PrintPage calls. Each page takes the next 28 rows,
         ' and the last page takes whatever is left up to NumeroRighe.
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             STARTC = ENDC
             ENDC = NumeroRighe
         Else
@@ -277,7 +277,7 @@ Public Class zLettere
         Next
         ' Puts the paging state back to page 1 after the last page, so another pass over the
         ' document (for example printing from the preview) starts again from row 0.
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             e.HasMorePages = False
             STARTC = 0
             ENDC = 0
