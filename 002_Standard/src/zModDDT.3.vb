@@ -122,7 +122,7 @@ Partial Public Class zModDDT
         ' Each call prints rows STARTC to ENDC-1 and moves the window on by 20. The last page ends
         ' at NumeroRighe. This depends on ENDC being 0 before the first page, which the reset
         ' below ensures. Example with 45 rows: pages cover rows 0-19, 20-39 and 40-44.
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             STARTC = ENDC
             ENDC = NumeroRighe
         Else
@@ -150,7 +150,7 @@ Partial Public Class zModDDT
                 RIGHEfatte = i + 1
             End If
         Next i
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             ' Totale
             Dim Per4_Iva, Per10_Iva, Per20_Iva, Per4_Imp, Per10_Imp, Per20_Imp, Per10_Esint, Per20_Esint As Double
             Dim TotIVA20 As Double
