@@ -249,7 +249,7 @@ Partial Public Class zModFattura
         ' previous page stopped, and the last page runs to NumeroRighe. With 45 rows the pages
         ' hold 0–19, 20–39 and 40–44. ENDC must still hold the previous page's end when this runs,
         ' so it cannot be reset between pages.
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             STARTC = ENDC
             ENDC = NumeroRighe
 
@@ -302,7 +302,7 @@ Partial Public Class zModFattura
         Next
         ' Parte IL RIEPILOGO 
         ' ######################
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             '    TOTALI PAGINA   
 
             TotTot20 = 0
