@@ -186,7 +186,7 @@ Partial Public Class zModFattura
         End If
         ' STARTC, ENDC, RigaI and RIGHEfatte keep their values between PrintPage calls. Each page
         ' resumes where the previous one stopped, and the last page runs up to NumeroRighe.
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             STARTC = ENDC
             ENDC = NumeroRighe
         Else
@@ -283,7 +283,7 @@ Partial Public Class zModFattura
             RigaI = RigaI + 1
         Next
         ' Only the last page carries the VAT breakdown, the totals and the charges.
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             Dim TImponibileFIVA1 As Double, TImponibileFIVA2 As Double, TImponibileFIVA3 As Double, TImponibileFIVA4 As Double, TImpostaFIVA1 As Double, TImpostaFIVA2 As Double, TImpostaFIVA3 As Double, TImpostaFIVA4 As Double, IvaFIVA1 As Double, IvaFIVA2 As Double, IvaFIVA3 As Double, IvaFIVA4 As Double, TotaleImposta As Double, TotaleIva As Double, Totale As Double
             Dim T1 As String, T2 As String, T3 As String, T4 As String, T5 As String, T6 As String, T7 As String, T8 As String, T9 As String, T10 As String, T11 As String, T12 As String, TotaleImponibile As Object, SpesTrasp As Object
             Dim j As Integer, ii As Integer
