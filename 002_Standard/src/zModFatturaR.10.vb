@@ -141,7 +141,7 @@ Partial Public Class zModFatturaR
         ' persist between PrintPage calls. Each page before the last moves the window forward by
         ' 20 rows, and the last page runs up to NumeroRighe. They are reset only at the end of the
         ' last page.
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             STARTC = ENDC
             ENDC = NumeroRighe
 
@@ -176,7 +176,7 @@ Partial Public Class zModFatturaR
             End If
 
         Next
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             Dim Str As String
             Dim Strx As String
             Dim K As String = ""
