@@ -100,7 +100,7 @@ Partial Class zModFatturaR
         e.Graphics.DrawString(stringa, fnt, Brushes.Black, 40, 240)
 
         'Calcolo riga iniziale e riga finale di stampa
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             STARTC = ENDC
             ENDC = NumeroRighe
         Else
@@ -199,7 +199,7 @@ Partial Class zModFatturaR
         Dim TotRigheFatt As String
         Dim TotDocumento As String = ""
         Dim ValoreCalcolatoNewR As String = ""
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             '****** Ultima pagina. **************
             For z = 0 To DataGridView1.RowCount - 1
                 Select Case DataGridView1.Rows(z).Cells(6).Value.ToString
