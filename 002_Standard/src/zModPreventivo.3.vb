@@ -113,7 +113,7 @@ Partial Public Class zModPreventivo
         ' Rows are printed 20 per page. STARTC and ENDC are form-level and carry over between
         ' PrintPage calls, so each page starts where the previous one stopped. Example with 45
         ' rows: 0-19, 20-39, then 40-44 on the last page.
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             STARTC = ENDC
             ENDC = NumeroRighe
         Else
@@ -156,7 +156,7 @@ Partial Public Class zModPreventivo
         Next
 
         '*********************** Totali Pagina ******************
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             Dim BaseImp1, BaseImp2, BaseImp3, BaseImp4, Iva1, IvaTot1, Iva2, IvaTot2, Iva3, IvaTot3, Iva4, IvaTot4, Imp1, Imp2, Imp3, Imp4, TotImp1, TotImp2, TotImp3, TOTomem, BaseImp1S, BaseImp2S, BaseImp3S, BaseImp4S As Double
             Dim SRigImp, SRigIva, Simbolo As String
             BaseImp1 = 0
