@@ -125,7 +125,7 @@ Partial Public Class zModRicevutaFiscale
         ' STARTC and ENDC carry over between PrintPage calls, so each page starts where the
         ' previous one ended. With 45 rows the pages cover rows 0-19, 20-39 and 40-44. Only
         ' the last page runs to NumeroRighe.
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             STARTC = ENDC
             ENDC = NumeroRighe
         Else
@@ -174,7 +174,7 @@ Partial Public Class zModRicevutaFiscale
 
 
         'AREA DEI PAGAMENTI
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             Dim iprezzo As Double = 0
             Dim totiva As Double = 0
             Dim iprezzo2 As Double = 0
