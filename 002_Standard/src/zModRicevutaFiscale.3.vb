@@ -158,7 +158,7 @@ Partial Public Class zModRicevutaFiscale
             e.Graphics.DrawString(datavisualizzata, fntngr, System.Drawing.Brushes.Black, 40, 963)
         End If
 
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             STARTC = ENDC
             ENDC = NumeroRighe
         Else
@@ -260,7 +260,7 @@ Partial Public Class zModRicevutaFiscale
         'qui finisce il dettaglio
 
         'TOTALI ORDINE 
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             ' Totals and the VAT table are drawn only on the last page.
             Dim ImpImp1, ImpImp2, ImpImp3, ImpImp4 As Double
             Dim IVAImp1, IVAImp2, IVAImp3, IVAImp4 As Double
