@@ -149,7 +149,7 @@ Partial Public Class zRevOrdinazione
         Dim myprezzo As String
         Dim StampaImponibile As Double
         'RIPETIZIONE DATAGRID()
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             STARTC = ENDC
             ENDC = NumeroRighe
         Else
@@ -206,7 +206,7 @@ Partial Public Class zRevOrdinazione
 
 
         'TOTALI
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             Dim ImponibileIVA1 As Double
             Dim ImponibileIVA2 As Double
             Dim ImponibileIVA3 As Double
