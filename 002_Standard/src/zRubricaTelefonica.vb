@@ -650,7 +650,7 @@ errorHandler:
 
         ' Each page starts where the previous one ended. Pages before the last advance by exactly
         ' 30 rows, and the last page stops at NumeroRighe so the loop never indexes past the grid.
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             STARTC = ENDC
             ENDC = NumeroRighe
         Else
@@ -774,7 +774,7 @@ errorHandler:
         ' page they are set back to their starting values, so the next rendering of the same
         ' document begins again at row 0. The preview and a print started from it are separate
         ' renderings.
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             e.HasMorePages = False
             STARTC = 0
             ENDC = 0
