@@ -151,7 +151,7 @@ Partial Public Class zVisualDDT
 
 
         '   Stampa righe
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             ' On the last page, rows run from where the previous page stopped to NumeroRighe.
             ' Other pages take the next 20 rows. With 45 rows, the pages cover 0-19, 20-39 and
             ' 40-44.
@@ -204,7 +204,7 @@ Partial Public Class zVisualDDT
 
         '   FINE Stampa righe
 
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
 
 
             TotaleImponibileT = 0
