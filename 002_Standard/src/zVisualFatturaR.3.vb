@@ -124,7 +124,7 @@ Partial Public Class zVisualFatturaR
 
         ' Middle pages take RigheAssegnatePerPagina more lines, and the last page takes whatever
         ' is left. With 30 lines and 12 per page, the ranges are 0-12, 12-24 and 24-30.
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             STARTC = ENDC
             ENDC = NumeroRighe
         Else
@@ -223,7 +223,7 @@ Partial Public Class zVisualFatturaR
             RigaI = RigaI + 1
         Next
 
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
 
             Dim TOTIVA1 As Double = 0
             Dim TOTIVA2 As Double = 0
