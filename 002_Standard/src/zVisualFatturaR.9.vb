@@ -149,7 +149,7 @@ Partial Public Class zVisualFatturaR
         ' Picks this page's row window [STARTC, ENDC). Every page but the last advances ENDC by
         ' 20, and the last page ends at NumeroRighe. For example, 45 rows give windows 0-20, 20-40
         ' and 40-45. ENDC carries over between calls, so it must be 0 before page 1.
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             STARTC = ENDC
             ENDC = NumeroRighe
         Else
@@ -194,7 +194,7 @@ Partial Public Class zVisualFatturaR
         Next qincr
 
         'TOTALI
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             Dim tAA As Double
             Dim tAB As Double
             Dim tAC As Double
