@@ -117,7 +117,7 @@ Partial Public Class zVisualOrdinazione
         End If
         'GRIGLIA CONTENENTE DETTAGLIO PRODOTTI
 
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             STARTC = ENDC
             ENDC = NumeroRighe
         Else
@@ -161,7 +161,7 @@ Partial Public Class zVisualOrdinazione
         Dim Diff3 As String
         Dim Diff4 As String
         Dim TotaleGen As String
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             Dim TotaleIVA1 As Double = 0
             Dim TotaleIVA2 As Double = 0
             Dim TotaleIVA3 As Double = 0
