@@ -157,7 +157,7 @@ Partial Public Class zVisualPreventivo
         End If
 
         'controllo se siamo sull'ultima pagina del documento
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             ' STARTC and ENDC persist between PrintPage calls, so STARTC must take the old ENDC
             ' before ENDC moves. Each page takes the next 20 rows, and the last page stops at
             ' NumeroRighe.
@@ -212,7 +212,7 @@ Partial Public Class zVisualPreventivo
         Next
 
         'i totali vanno scritti solo nell'ultima pagina
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
 
             Dim totIva1, totIva2, totIva3, totIva4 As Double
             Dim K As Integer
