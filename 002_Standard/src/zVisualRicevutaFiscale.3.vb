@@ -138,7 +138,7 @@ Partial Public Class zVisualRicevutaFiscale
         ' The slots for this page run from STARTC to ENDC-1. Middle pages move on by
         ' RigheAssegnatePerPagina, and the last page ends at NumeroRighe. For example, 30 per page
         ' and 70 lines give 0-30, 30-60 and 60-70.
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             STARTC = ENDC
             ENDC = NumeroRighe
         Else
@@ -239,7 +239,7 @@ Partial Public Class zVisualRicevutaFiscale
         Next
 
 
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
 
             Dim RigaAliquota As Integer
             Dim SommaImponibile10 As Double = 0
