@@ -178,7 +178,7 @@ Partial Public Class zVisualRicevutaFiscale
         '----------------------------------riporto dop piede
 
 
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
             ' Each page continues from where the previous page stopped. The last page ends at
             ' NumeroRighe, and the other pages take exactly 20 rows. With 45 rows there are 3
             ' pages, covering rows 0-19, 20-39 and 40-44.
@@ -229,7 +229,7 @@ Partial Public Class zVisualRicevutaFiscale
 
         '-----------------------metto iva, imponibile e imposta
 
-        If NumPagParziale = NumPagine Then
+        If NumPagParziale >= NumPagine Then
 
             Imponibile1 = 0
             Imponibile2 = 0
