@@ -219,6 +219,8 @@ Errore:
 
 ErrorHandler:
         If Err.Number Then
+            If oReader IsNot Nothing AndAlso Not oReader.IsClosed Then oReader.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbNewLine & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim appPath As String = Application.StartupPath + "\Error.log"
             System.IO.File.AppendAllText(appPath, System.DateTime.Now.Day.ToString + "/" + System.DateTime.Now.Month.ToString + "/" + System.DateTime.Now.Year.ToString + " Ora:" + CStr(System.DateTime.Now.Hour) + ":" + CStr(System.DateTime.Now.Minute) + " - " + "Error Number: " + CStr(Err.Number) + " Line:" + CStr(Err.Erl) + " in Form " + Me.Name.ToString + " - Descrizione Tecnica: " + Err.Description + vbNewLine)
