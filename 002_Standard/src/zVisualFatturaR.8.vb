@@ -173,6 +173,9 @@ Error_riempicampicliente:
             ' Appends one line per error to Error.log in the startup folder. Hour and minute are
             ' not zero-padded, so 9:05 is written as "Ora:9:5".
             File.AppendAllText(filename, Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora" & ":" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbNewLine)
+            If risultaricordoId IsNot Nothing Then risultaricordoId.Close()
+            If risultaricordosqlcliente IsNot Nothing Then risultaricordosqlcliente.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
         Else
             Exit Sub
         End If
@@ -315,6 +318,11 @@ Error_riempiGRIGLIAfatture:
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbNewLine & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim filename As String = Application.StartupPath & "\Error.log"
             File.AppendAllText(filename, Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora" & ":" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbNewLine)
+            If risultaricordosqlnumeroapertefatture IsNot Nothing Then risultaricordosqlnumeroapertefatture.Close()
+            If risultaricordosqlrifcliente IsNot Nothing Then risultaricordosqlrifcliente.Close()
+            If risultaricordosqlapertefatture IsNot Nothing Then risultaricordosqlapertefatture.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
+            If objConnectionbis IsNot Nothing AndAlso objConnectionbis.State = ConnectionState.Open Then objConnectionbis.Close()
         Else
             Exit Sub
         End If
