@@ -84,6 +84,9 @@ Partial Public Class zVisualOrdinazione
 ' logged.
 errore_:
         If Err.Number <> 0 Then
+            If objConnection.State <> ConnectionState.Closed Then
+                objConnection.Close()
+            End If
             MsgBox("Unexpected error" + Err.Number.ToString + " in Form " + Me.Name.ToString + vbCrLf + "Contattare il Fornitore del Software per segnalare l'errore.")
             IO.File.AppendAllText(Application.StartupPath + "\Error.log", Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
         Else
@@ -124,6 +127,9 @@ errore_:
         End If
 errore_:
         If Err.Number <> 0 Then
+            If objConnection.State <> ConnectionState.Closed Then
+                objConnection.Close()
+            End If
             MsgBox("Unexpected error" + Err.Number.ToString + " in Form " + Me.Name.ToString + vbCrLf + "Contattare il Fornitore del Software per segnalare l'errore.")
             IO.File.AppendAllText(Application.StartupPath + "\Error.log", Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
         Else
@@ -262,11 +268,10 @@ errore_:
     End Sub
 
     Private Sub ComboBox2_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox2.SelectedIndexChanged
-        ' Here TextBox14 is compared with the unit price alone, not with price times quantity as
-        ' in the TextChanged handlers.
+        ' Here TextBox14 is compared with price times quantity, as in the TextChanged handlers.
         On Error Resume Next
         Dim numms As Double = TextBox14.Text
-        Dim somme As Double = TextBox12.Text
+        Dim somme As Double = TextBox12.Text * 1 * TextBox10.Text
         If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And numms <= somme Then
             Button5.Enabled = True
         Else
@@ -276,7 +281,7 @@ errore_:
     Private Sub ComboBox3_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox3.SelectedIndexChanged
         On Error Resume Next
         Dim numms As Double = TextBox14.Text
-        Dim somme As Double = TextBox12.Text
+        Dim somme As Double = TextBox12.Text * 1 * TextBox10.Text
         If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And numms <= somme Then
             Button5.Enabled = True
         Else
@@ -308,8 +313,10 @@ errore_:
         Else
             Button6.Enabled = False
         End If
+        Dim righe As Integer = DataGridView1.Rows.Count
         inserisciriga()
-        aggiornatotali()
+        ' A line that fails is taken out again by inserisciriga, so it adds nothing to the totals.
+        If DataGridView1.Rows.Count > righe Then aggiornatotali()
     End Sub
 
     ''' <summary>
