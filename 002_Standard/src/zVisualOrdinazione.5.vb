@@ -9,9 +9,13 @@ Partial Public Class zVisualOrdinazione
 
     'Inserimento delle righe di vendita
     Private Sub inserisciriga()
-        ' If a step fails, the row added below stays in the grid with only some cells filled.
+        ' If a step fails, the row added below is removed and the exemption state is restored.
+        Dim riga As Integer = -1
+        Dim artivaPrec = ARTIVA
+        Dim abilitatoPrec As Boolean = ComboBox6.Enabled
         On Error GoTo Err_
         DataGridView1.Rows.Add(1)
+        riga = DataGridView1.Rows.Count - 1
         Dim esito
         'inserimento coppie di dati quantità e nome del materiale
         If Not UBound(Split(TextBox12.Text, ",")) = 1 Then esito = ",00" Else esito = ""
@@ -47,6 +51,11 @@ Err_:
             File.AppendAllText(Application.StartupPath & "\Error.log", DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & _
                         DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & _
                         Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
+            If riga >= 0 Then
+                DataGridView1.Rows.RemoveAt(riga)
+                ARTIVA = artivaPrec
+                ComboBox6.Enabled = abilitatoPrec
+            End If
         End If
     End Sub
 
@@ -177,6 +186,8 @@ Err_:
             File.AppendAllText(Application.StartupPath & "\Error.log", DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & _
                         DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & _
                         Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
+            If objDataReader IsNot Nothing AndAlso Not objDataReader.IsClosed Then objDataReader.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
         End If
     End Sub
 
