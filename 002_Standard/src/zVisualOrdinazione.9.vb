@@ -2,9 +2,14 @@ Imports MySql.Data.MySqlClient
 Imports System.IO
 Partial Public Class zVisualOrdinazione
     Inherits System.Windows.Forms.Form
+    Private rigaerrata As Boolean = False
 
     Private Sub aggiornatotali()
         On Error GoTo gestioneerrori
+        If rigaerrata Then
+            rigaerrata = False
+            Exit Sub
+        End If
         Dim LPIVA As Integer = 0
         Dim iva As Integer = 0
         Select Case ComboBox3.Text
@@ -49,8 +54,9 @@ gestioneerrori:
     Private Sub inserisciriga()
         On Error GoTo gestioneerrori
         Dim virgola
+        rigaerrata = False
         ' The row is added before its cells are filled. If a later step fails, the partly filled
-        ' row stays in the grid.
+        ' row is removed again.
         DataGridView1.Rows.Add(1)
         ' With exactly one comma the price is kept as typed. Otherwise ",00" is appended, so "12"
         ' becomes "12,00".
@@ -98,6 +104,8 @@ gestioneerrori:
                                " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & _
                                " Line:" & Err.Erl & " in Form " & Me.Name.ToString & _
                                " - Descrizione Tecnica: " & Err.Description & Chr(13) & Chr(10))
+            rigaerrata = True
+            DataGridView1.Rows.RemoveAt(DataGridView1.Rows.Count - 1)
         End If
     End Sub
     Private Sub cancellariga()
@@ -215,6 +223,8 @@ gestioneerrori:
         End If
         Exit Sub
 gestioneerrori:
+        If Not rs1 Is Nothing AndAlso Not rs1.IsClosed Then rs1.Close()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
         If Err.Number <> 0 Then
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & Chr(13) & Chr(10) & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim filewrite As String
