@@ -212,7 +212,7 @@ errore1:
         End If
 
         ' Query the client info in DB and fill the appropriate TextBox
-        Sql = "SELECT * FROM Anagrafica WHERE ID=" & CLIENTE(ComboBox1.SelectedIndex) & ""
+        Sql = "SELECT * FROM Anagrafica WHERE ID=" & CLIENTE(ComboBox8.SelectedIndex) & ""
 
         objCmd = New MySqlCommand(Sql, objConnection)
         objDr = objCmd.ExecuteReader
@@ -270,6 +270,9 @@ errore1:
 
 errore1:
         If Err.Number <> 0 Then
+            If objDr1 IsNot Nothing AndAlso Not objDr1.IsClosed Then objDr1.Close()
+            If objDr2 IsNot Nothing AndAlso Not objDr2.IsClosed Then objDr2.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             IO.File.AppendAllText(Application.StartupPath & "\Error.log", DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
         End If
@@ -300,6 +303,7 @@ errore1:
             PrintPreviewDialog1.Document.PrinterSettings.PrinterName = Principale.TextBox8.Text
         End If
         PrintPreviewDialog1.ShowDialog()
+        PrintPreviewDialog1.Dispose()
 
     End Sub
 
