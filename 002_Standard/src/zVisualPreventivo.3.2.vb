@@ -194,9 +194,10 @@ bykey:
 
 
         ' The order matters: aggiornatotali takes the last grid row as the line to add, so the
-        ' line must be inserted first.
+        ' line must be inserted first. A line that inserisciriga could not add leaves the totals.
+        Dim righe As Integer = DataGridView1.Rows.Count
         inserisciriga()
-        aggiornatotali()
+        If DataGridView1.Rows.Count > righe Then aggiornatotali()
 
 
     End Sub

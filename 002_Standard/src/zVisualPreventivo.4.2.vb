@@ -16,7 +16,8 @@ Partial Public Class zVisualPreventivo
         On Error GoTo Gestione_Errore
         Dim Prezzo As Object
         Dim Diff As Double
-        DataGridView1.Rows.Add(1)
+        Dim RigaAggiunta As Integer = -1
+        RigaAggiunta = DataGridView1.Rows.Add(1)
         ' A price with exactly one comma already has decimals and is kept. Any other text gets
         ' ",00" appended, so "12" becomes "12,00".
         If UBound(Split(TextBox12.Text, ",")) = 1 Then
@@ -60,6 +61,7 @@ Partial Public Class zVisualPreventivo
 ' Normal flow also reaches this label. Err.Number is then zero, so nothing is shown or logged.
 Gestione_Errore:
         If Err.Number Then
+            If RigaAggiunta >= 0 Then DataGridView1.Rows.RemoveAt(RigaAggiunta)
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             File.AppendAllText(Application.StartupPath & "\Error.log", DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
         End If
@@ -172,6 +174,8 @@ Gestione_Errore:
 
 Gestione_Errore:
         If Err.Number Then
+            If dr IsNot Nothing AndAlso Not dr.IsClosed Then dr.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             File.AppendAllText(Application.StartupPath & "\Error.log", DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
         End If
