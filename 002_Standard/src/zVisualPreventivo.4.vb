@@ -115,6 +115,8 @@ Partial Public Class zVisualPreventivo
 ' logging.
 errHandler:
         If Err.Number <> 0 Then
+            If dr IsNot Nothing AndAlso Not dr.IsClosed Then dr.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
 
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim sPatho As String = Application.StartupPath & "\Error.log"
@@ -190,6 +192,8 @@ errHandler:
 
 errHandler:
         If Err.Number <> 0 Then
+            If dr IsNot Nothing AndAlso Not dr.IsClosed Then dr.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
 
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim sPatho As String = Application.StartupPath & "\Error.log"
@@ -409,10 +413,9 @@ errHandler:
 
 
         COSTO_NOLEGGIO = TextBox14.Text
-        IMPONIBILE = TextBox12.Text
+        IMPONIBILE = TextBox12.Text * TextBox10.Text
 
-        ' Here the cost in TextBox14 is compared with TextBox12 alone, without multiplying by the
-        ' quantity.
+        ' Same check as in the text boxes: TextBox14 against TextBox12 times the quantity.
         If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And COSTO_NOLEGGIO <= IMPONIBILE Then
             Button5.Enabled = True
         Else
@@ -429,9 +432,9 @@ errHandler:
 
 
         COSTO_NOLEGGIO = TextBox14.Text
-        IMPONIBILE = TextBox12.Text
+        IMPONIBILE = TextBox12.Text * TextBox10.Text
 
-        ' Same check as in ComboBox2: TextBox14 against TextBox12, quantity not included.
+        ' Same check as in the text boxes: TextBox14 against TextBox12 times the quantity.
         If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And COSTO_NOLEGGIO <= IMPONIBILE Then
             Button5.Enabled = True
 
