@@ -83,6 +83,7 @@ Partial Public Class zVisualPreventivo
         Dim utente As String
         Dim dbCommand7 As MySqlCommand
         Dim dbAdapter7 As MySqlDataAdapter
+        Dim trans As MySqlTransaction = Nothing
 
         Try
 
@@ -122,12 +123,12 @@ Partial Public Class zVisualPreventivo
             Reader2.Close()
 
 
-            Sql = "UPDATE Preventivi SET (Numero=@numero,Giorno=@giorno,Mese=@mese,Anno=@anno,Pagamento=@pagamento,ST=@st,SIN=@sin,SIM=@sim) WHERE ID=@id"
+            Sql = "UPDATE Preventivi SET Numero=@numero,Giorno=@giorno,Mese=@mese,Anno=@anno,Pagamento=@pagamento,ST=@st,SIN=@sin,SIM=@sim WHERE ID=@id"
             dbCommand2 = New MySqlCommand(Sql, objConnection)
             dbCommand2.Parameters.AddWithValue("@numero", ComboBox7.Text)
             dbCommand2.Parameters.AddWithValue("@giorno", GIORNO)
             dbCommand2.Parameters.AddWithValue("@mese", Me.ComboBox9.Text)
-            dbCommand2.Parameters.AddWithValue("@anno", Me.ComboBox9.Text)
+            dbCommand2.Parameters.AddWithValue("@anno", Me.ComboBox1.Text)
             dbCommand2.Parameters.AddWithValue("@pagamento", Me.ComboBox4.Text)
             dbCommand2.Parameters.AddWithValue("@st", Me.TextBox15.Text)
             dbCommand2.Parameters.AddWithValue("@sin", Me.TextBox16.Text)
@@ -159,7 +160,7 @@ Partial Public Class zVisualPreventivo
 
             Reader3.Close()
 
-            Sql = "UPDATE IntestazionePreventivo SET (Nome=@nome,Via=@via,N=@n,CAP=@cap,Citta=@citta,Stato=@stato,Piva=@piva,CF=@cf,Reg=@reg,Logo=@logo) WHERE Fattura=@fattura"
+            Sql = "UPDATE IntestazionePreventivo SET Nome=@nome,Via=@via,N=@n,CAP=@cap,Citta=@citta,Stato=@stato,Piva=@piva,CF=@cf,Reg=@reg,Logo=@logo WHERE Fattura=@fattura"
             dbCommand5 = New MySqlCommand(Sql, objConnection)
             dbCommand5.Parameters.AddWithValue("@nome", nome)
             dbCommand5.Parameters.AddWithValue("@via", via)
@@ -176,7 +177,7 @@ Partial Public Class zVisualPreventivo
 
 
             ' A SelectedIndex of -1 makes CLIENTE(-1) throw, which lands in the Catch block.
-            Sql = "SELECT count(*) FROM Anagrafica WHERE ID=" & CLIENTE(ComboBox1.SelectedIndex) & ""
+            Sql = "SELECT count(*) FROM Anagrafica WHERE ID=" & CLIENTE(ComboBox8.SelectedIndex) & ""
 
             dbCommand6 = New MySqlCommand(Sql, objConnection)
 
@@ -184,14 +185,16 @@ Partial Public Class zVisualPreventivo
             Reader4 = dbCommand6.ExecuteReader()
 
             Reader4.Read()
+            Dim contaCli As Long = CLng(Reader4(0))
+            Reader4.Close()
 
             ' A count of 1 means the customer still exists, so the stored master data is copied.
             ' Otherwise the values typed on the form are saved instead.
-            If Reader4(0) = 1 Then
+            If contaCli = 1 Then
 
                 'Aggiorna Fattura
 
-                Sql = "SELECT * FROM Anagrafica WHERE ID=" & CLIENTE(ComboBox1.SelectedIndex) & ""
+                Sql = "SELECT * FROM Anagrafica WHERE ID=" & CLIENTE(ComboBox8.SelectedIndex) & ""
                 dbCommand6 = New MySqlCommand(Sql, objConnection)
 
                 ReaderCli = dbCommand6.ExecuteReader()
@@ -221,7 +224,7 @@ Partial Public Class zVisualPreventivo
                 Else
                     lingua = "CN"
                 End If
-                Sql = "UPDATE ClientePreventivo SET (Nome=@nome,Via=@via,N=@n,CAP=@cap,Città=@citta,Piva=@piva,CF=@cf,Stato=@stato,Prov=@prov,Intestazione=@intestazione)  WHERE Fattura=@fattura"
+                Sql = "UPDATE ClientePreventivo SET Nome=@nome,Via=@via,N=@n,CAP=@cap,Città=@citta,Piva=@piva,CF=@cf,Stato=@stato,Prov=@prov,Intestazione=@intestazione  WHERE Fattura=@fattura"
                 dbCommand6 = New MySqlCommand(Sql, objConnection)
                 dbCommand6.Parameters.AddWithValue("@nome", NOMECLI)
                 dbCommand6.Parameters.AddWithValue("@via", VIACLI)
@@ -250,7 +253,7 @@ Partial Public Class zVisualPreventivo
                     lingua = "CN"
                 End If
 
-                Sql = "UPDATE ClientePreventivo SET (Nome=@nome,Via=@via,N=@n,CAP=@cap,Città=@citta,Piva=@piva,CF=@cf,Stato=@stato,Prov=@prov,Intestazione=@intestazione) WHERE Fattura=@fattura"
+                Sql = "UPDATE ClientePreventivo SET Nome=@nome,Via=@via,N=@n,CAP=@cap,Città=@citta,Piva=@piva,CF=@cf,Stato=@stato,Prov=@prov,Intestazione=@intestazione WHERE Fattura=@fattura"
                 dbCommand6 = New MySqlCommand(Sql, objConnection)
                 dbCommand6.Parameters.AddWithValue("@nome", Me.ComboBox1.Text)
                 dbCommand6.Parameters.AddWithValue("@via", Me.TextBox8.Text)
@@ -267,10 +270,12 @@ Partial Public Class zVisualPreventivo
             End If
 
             ' All existing lines are deleted and the grid is written back in full. An empty grid
-            ' leaves the quote with no lines. No transaction wraps the delete and the inserts, so
-            ' an error partway through keeps only the rows inserted so far.
+            ' leaves the quote with no lines. A transaction wraps the delete and the inserts, so
+            ' an error partway through keeps the existing rows.
+            trans = objConnection.BeginTransaction()
             Sql = "DELETE FROM ContenutoPreventivo WHERE Fattura=" & fattura & ""
             dbCommand6 = New MySqlCommand(Sql, objConnection)
+            dbCommand6.Transaction = trans
             dbAdapter6 = CType(dbCommand6.ExecuteScalar(), MySqlDataAdapter)
 
             For i = 0 To Me.DataGridView1.RowCount - 1
@@ -286,39 +291,26 @@ Partial Public Class zVisualPreventivo
                 iva = CStr(Me.DataGridView1.Rows(i).Cells(6).Value)
                 sconto = CStr(Me.DataGridView1.Rows(i).Cells(7).Value)
 
-                ' Only "4", "10", "20" and "Esente" set the rate. Any other text keeps the
-                ' previous row's rate, or 0 on the first row. For example, a row with "10"
-                ' followed by a row with "22" stores 0.1 for both.
-                If iva = "4" Then
-                    IVAPercENT = 0.04
-                End If
-
-                If iva = "10" Then
-                    IVAPercENT = 0.1
-                End If
-
-                If iva = "20" Then
-                    IVAPercENT = 0.2
-                End If
-
-                If iva = "Esente" Then
-                    IVAPercENT = 0
-                End If
+                ' A numeric rate is taken as a percentage: "22" is stored as 0.22. "Esente" and
+                ' an empty cell give 0.
+                If IsNumeric(iva) Then IVAPercENT = CDbl(iva) / 100 Else IVAPercENT = 0
 
                 ' fattura is an Integer read from the database, which is why it is concatenated
                 ' rather than passed as a parameter.
                 Sql = "INSERT INTO ContenutoPreventivo (Fattura,Descrizione,Un,Quantità,PrezzoUni,AliquotaIVA,Sconto) VALUES (" & fattura & ",@descrizione,@unita,@quantita,@prezzo,@aliquota,@sconto)"
                 dbCommand7 = New MySqlCommand(Sql, objConnection)
+                dbCommand7.Transaction = trans
                 dbCommand7.Parameters.AddWithValue("@descrizione", descrizione1)
                 dbCommand7.Parameters.AddWithValue("@unita", unita)
                 dbCommand7.Parameters.AddWithValue("@quantita", quantita)
                 dbCommand7.Parameters.AddWithValue("@prezzo", prezzo)
-                ' CStr formats with the current culture, so 0.1 becomes "0,1" under Italian
-                ' settings.
-                dbCommand7.Parameters.AddWithValue("@aliquota", CStr(IVAPercENT))
+                ' The rate is passed as a number, so the current culture does not affect it.
+                dbCommand7.Parameters.AddWithValue("@aliquota", IVAPercENT)
                 dbCommand7.Parameters.AddWithValue("@sconto", sconto)
                 dbAdapter7 = CType(dbCommand7.ExecuteScalar(), MySqlDataAdapter)
             Next
+            trans.Commit()
+            trans = Nothing
 
             ' Reopens the connection if it was closed, so the log insert has a connection to run
             ' on.
@@ -356,6 +348,9 @@ Partial Public Class zVisualPreventivo
 
         Catch ex As Exception
 
+            If trans IsNot Nothing Then trans.Rollback()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
+
             ' Inside a Catch block Visual Basic fills Err from the caught exception, so Err.Number
             ' is non-zero here.
             If Err.Number <> 0 Then
@@ -383,11 +378,11 @@ Partial Public Class zVisualPreventivo
     End Sub
 
     ''' <summary>
-    ''' Clears TextBox12 when it still shows "0,00".
+    ''' Clears TextBox15 when it still shows "0,00".
     ''' </summary>
     Private Sub TextBox15_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBox15.MouseClick
-        If Me.TextBox12.Text = "0,00" Then
-            Me.TextBox12.Text = ""
+        If Me.TextBox15.Text = "0,00" Then
+            Me.TextBox15.Text = ""
         End If
     End Sub
 
@@ -401,8 +396,8 @@ Partial Public Class zVisualPreventivo
     End Sub
 
     Private Sub TextBox16_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBox16.MouseClick
-        If Me.TextBox12.Text = "0,00" Then
-            Me.TextBox12.Text = ""
+        If Me.TextBox16.Text = "0,00" Then
+            Me.TextBox16.Text = ""
         End If
     End Sub
 
@@ -416,8 +411,8 @@ Partial Public Class zVisualPreventivo
     End Sub
 
     Private Sub TextBox17_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBox17.MouseClick
-        If Me.TextBox12.Text = "0,00" Then
-            Me.TextBox12.Text = ""
+        If Me.TextBox17.Text = "0,00" Then
+            Me.TextBox17.Text = ""
         End If
     End Sub
 
