@@ -475,9 +475,10 @@ errHandler:
 
 
         ' Order matters: aggiornatotali adds the last row of DataGridView1, so the line must be
-        ' inserted first.
+        ' inserted first. A line that inserisciriga could not add leaves the totals as they are.
+        Dim righe As Integer = DataGridView1.Rows.Count
         inserisciriga()
-        aggiornatotali()
+        If DataGridView1.Rows.Count > righe Then aggiornatotali()
 
     End Sub
     ''' <summary>

@@ -10,10 +10,11 @@ Partial Public Class zVisualPreventivo
 
     Private Sub inserisciriga()
         On Error GoTo Err_Handler
+        Dim NuovaRiga As Integer = -1
 
         ' The code takes the last row, Rows.Count - 1, as the row just added, and fills it cell by
         ' cell.
-        DataGridView1.Rows.Add(1)
+        NuovaRiga = DataGridView1.Rows.Add(1)
         Dim NUA As String
         ' Split on the comma gives an upper bound of 1 only when the text holds exactly one comma.
         ' In that case the decimals are kept as typed; otherwise ",00" is appended, so "12" is
@@ -61,6 +62,9 @@ Partial Public Class zVisualPreventivo
 
         Exit Sub
 Err_Handler:
+        If NuovaRiga >= 0 Then
+            DataGridView1.Rows.RemoveAt(NuovaRiga)
+        End If
 
         MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.", MsgBoxStyle.OkOnly)
 
@@ -200,6 +204,12 @@ Err_Handler:
         End If
         Exit Sub
 Err_Handler:
+        If objDataReader IsNot Nothing AndAlso Not objDataReader.IsClosed Then
+            objDataReader.Close()
+        End If
+        If Me.objConnection.State = ConnectionState.Open Then
+            Me.objConnection.Close()
+        End If
 
         MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.", MsgBoxStyle.OkOnly)
 
