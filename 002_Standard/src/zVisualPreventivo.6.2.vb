@@ -118,7 +118,9 @@ Errore:
     ''' Choosing a quote number reloads the whole quote and the page count.
     ''' </summary>
     Private Sub ComboBox7_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboBox7.SelectedIndexChanged
-        caricadatifattura()
+        If ComboBox7.SelectedIndex <> -1 Then
+            caricadatifattura()
+        End If
     End Sub
     Private Sub caricadatifattura()
         'questa procedura chiama le funzioni atte a riempire il datagrid con le voci di preventivo, la combo delle aliquote IVA e le textbox con i dati del cliente
@@ -137,10 +139,10 @@ Errore:
         If objConnection.State = ConnectionState.Closed Then
             objConnection.Open()
         End If
+        Dim Reader3 As MySqlDataReader = Nothing
         Try
             Dim stringasql As Object
             Dim objCommand3 As MySqlCommand
-            Dim Reader3 As MySqlDataReader
             ' IDF is an Integer, so only a number goes into the query text.
             stringasql = "SELECT iva1,iva2,iva3,iva4 FROM IvaPreventivi WHERE IDfattura=" & IDF & ""
             objCommand3 = New MySqlCommand(stringasql, objConnection)
@@ -154,6 +156,9 @@ Errore:
             riempiiva(Reader3(0), Reader3(1), Reader3(2), Reader3(3))
             Reader3.Close()
         Catch ex As Exception
+            If Reader3 IsNot Nothing AndAlso Not Reader3.IsClosed Then
+                Reader3.Close()
+            End If
             DataGridView2.Rows(0).Cells(1).Value = FIVA1 & "%"
             DataGridView2.Rows(1).Cells(1).Value = FIVA2 & "%"
             DataGridView2.Rows(2).Cells(1).Value = FIVA3 & "%"
@@ -307,6 +312,9 @@ Errore:
         End If
 Errore:
         If Err.Number <> 0 Then
+            If objConnection.State = ConnectionState.Open Then
+                objConnection.Close()
+            End If
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             File.AppendAllText(Application.StartupPath & "\" & "Error.log", Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & CStr(Date.Now.Hour) & ":" & CStr(Date.Now.Minute) & " - Error Number: " & CStr(Err.Number) & " Line:" & CStr(Err.Erl) & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
             Exit Sub
