@@ -186,6 +186,13 @@ errGdv1:
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbNewLine & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim appLog As String = Application.StartupPath & "\Error.log"
             File.AppendAllText(appLog, System.DateTime.Now.Day.ToString & "/" & System.DateTime.Now.Month.ToString & "/" & System.DateTime.Now.Year.ToString & " Ora:" & System.DateTime.Now.Hour & ":" & System.DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbNewLine)
+            ' Closing each connection also closes any reader still open on it.
+            If objConnection.State <> ConnectionState.Closed Then
+                objConnection.Close()
+            End If
+            If objConnectionbis.State <> ConnectionState.Closed Then
+                objConnectionbis.Close()
+            End If
             Exit Sub
         End If
     End Sub
