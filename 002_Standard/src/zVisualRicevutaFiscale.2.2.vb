@@ -320,6 +320,8 @@ Partial Public Class zVisualRicevutaFiscale
                 File.AppendAllText(Application.StartupPath & "\Error.log", Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbNewLine)
                 Exit Sub
             End If
+        Finally
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
         End Try
     End Sub
 
