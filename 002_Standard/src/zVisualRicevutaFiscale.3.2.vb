@@ -152,6 +152,9 @@ Partial Public Class zVisualRicevutaFiscale
 
         Exit Sub
 gestErr:
+        If objConnection.State <> ConnectionState.Closed Then
+            objConnection.Close()
+        End If
         If Err.Number <> 0 Then
             MsgBox("Unexpected error" + Err.Number.ToString + " in Form " + Me.Name.ToString + vbCrLf + "Contattare il Fornitore del Software per segnalare l'errore.")
             ' The True argument appends to Error.log in the program folder instead of overwriting
@@ -200,6 +203,9 @@ gestErr:
 
         Exit Sub
 gestErr:
+        If objConnection.State <> ConnectionState.Closed Then
+            objConnection.Close()
+        End If
         If Err.Number <> 0 Then
             MsgBox("Unexpected error" + Err.Number.ToString + " in Form " + Me.Name.ToString + vbCrLf + "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim objWriter As New System.IO.StreamWriter(System.Windows.Forms.Application.StartupPath & "\Error.log", True)
