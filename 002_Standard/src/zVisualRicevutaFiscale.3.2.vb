@@ -313,9 +313,11 @@ gestErr:
             Button6.Enabled = False
         End If
 
+        Dim righe As Integer = DataGridView1.Rows.Count
         inserisciriga()
-        ' Must follow inserisciriga, because aggiornatotali reads the row just added.
-        aggiornatotali()
+        ' Must follow inserisciriga, because aggiornatotali reads the row just added; a line it
+        ' could not add is not counted.
+        If DataGridView1.Rows.Count > righe Then aggiornatotali()
     End Sub
 
     Private Sub aggiornatotali()

@@ -5,9 +5,11 @@ Partial Public Class zVisualRicevutaFiscale
 
     Private Sub inserisciriga()
         On Error GoTo Err_Handler
-        ' The row is added before any field is read, so an error further down leaves it in the
-        ' grid, partly filled.
+        ' The row is added before any field is read, so an error further down removes it again
+        ' in the handler.
+        Dim rigaaggiunta As Boolean = False
         DataGridView1.Rows.Add(1)
+        rigaaggiunta = True
         Dim lsta
         ' Exactly one comma counts as already having decimals. Otherwise ",00" is appended, so
         ' "12" becomes "12,00".
@@ -51,6 +53,9 @@ Partial Public Class zVisualRicevutaFiscale
         Exit Sub
 Err_Handler:
         If Err.Number <> 0 Then
+            If rigaaggiunta Then
+                DataGridView1.Rows.RemoveAt(DataGridView1.Rows.Count - 1)
+            End If
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & _
             "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim fp As String
@@ -165,7 +170,7 @@ Err_Handler:
         End If
         Dim mySqlString As String
         Dim objCommand As MySqlCommand
-        Dim result As MySqlDataReader
+        Dim result As MySqlDataReader = Nothing
         Dim CCC As String
         CCC = ComboBox5.Text
         mySqlString = "SELECT * FROM Materiale WHERE CodInterno=@CodInterno"
@@ -180,7 +185,7 @@ Err_Handler:
         TextBox11.Text = result.Item(1).ToString
         TextBox12.Text = result.Item(5).ToString
         result.Close()
-        ' The reader and connection are closed only when no error occurs before this point.
+        ' The reader and connection are closed here, or in the handler when an error occurs.
         If objConnection.State = ConnectionState.Open Then
             objConnection.Close()
         End If
@@ -197,6 +202,12 @@ Err_Handler:
             " Ora:" & System.DateTime.Now.Hour & ":" & System.DateTime.Now.Minute & " - " & _
             "Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & _
             Err.Description & ControlChars.NewLine)
+        End If
+        If Not result Is Nothing AndAlso Not result.IsClosed Then
+            result.Close()
+        End If
+        If objConnection.State = ConnectionState.Open Then
+            objConnection.Close()
         End If
     End Sub
 
