@@ -322,9 +322,7 @@ errorHandler:
         Dim a As Double
         a = TextBox14.Text
         Dim b As Double
-        b = TextBox12.Text
-        ' Here TextBox14 is compared with TextBox12 alone, without the quantity in TextBox10, so
-        ' the result can differ from the text handlers.
+        b = TextBox12.Text * 1 * TextBox10.Text
         If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And a <= b Then
             Button5.Enabled = True
         Else
@@ -338,7 +336,7 @@ errorHandler:
         Dim a As Double
         a = TextBox14.Text
         Dim b As Double
-        b = TextBox12.Text
+        b = TextBox12.Text * 1 * TextBox10.Text
         If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And a <= b Then
             Button5.Enabled = True
         Else
