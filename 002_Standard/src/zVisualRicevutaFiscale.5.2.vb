@@ -33,14 +33,14 @@ Partial Public Class zVisualRicevutaFiscale
         Dim id As Integer = dr(0)
         dr.Close()
 
-        Sql = "UPDATE RicevuteFiscali SET (Numero=@numero,Giorno=@giorno,Mese=@mese,Anno=@anno,Pagamento=@pagamento,ST=@st,SIN=@sin,SIM=@sim) WHERE ID=@id"
+        Sql = "UPDATE RicevuteFiscali SET Numero=@numero,Giorno=@giorno,Mese=@mese,Anno=@anno,Pagamento=@pagamento,ST=@st,SIN=@sin,SIM=@sim WHERE ID=@id"
         Dim dac As MySqlCommand = New MySqlCommand(Sql, objConnection)
         dac.Parameters.AddWithValue("@numero", ComboBox7.Text)
         ' VB names are not case-sensitive, so GIORNO here is the local giorno declared above and
         ' holds today's day, not the class field.
         dac.Parameters.AddWithValue("@giorno", GIORNO)
         dac.Parameters.AddWithValue("@mese", ComboBox9.Text)
-        dac.Parameters.AddWithValue("@anno", ComboBox9.Text)
+        dac.Parameters.AddWithValue("@anno", ComboBox1.Text)
         dac.Parameters.AddWithValue("@pagamento", ComboBox4.Text)
         dac.Parameters.AddWithValue("@st", TextBox15.Text)
         dac.Parameters.AddWithValue("@sin", TextBox16.Text)
@@ -79,7 +79,7 @@ Partial Public Class zVisualRicevutaFiscale
 
         dr1.Close()
 
-        Sql = "UPDATE IntestazioneRicevutaFiscale SET (Nome=@nome,Via=@via,N=@n,CAP=@cap,Citta=@citta,Stato=@stato,Piva=@piva,CF=@cf,Reg=@reg,Logo=@logo) WHERE Fattura=@fattura"
+        Sql = "UPDATE IntestazioneRicevutaFiscale SET Nome=@nome,Via=@via,N=@n,CAP=@cap,Citta=@citta,Stato=@stato,Piva=@piva,CF=@cf,Reg=@reg,Logo=@logo WHERE Fattura=@fattura"
         dac1 = New MySqlCommand(Sql, objConnection)
         dac1.Parameters.AddWithValue("@nome", nome)
         dac1.Parameters.AddWithValue("@via", via)
@@ -101,9 +101,11 @@ Partial Public Class zVisualRicevutaFiscale
         Dim drCount As MySqlDataReader
         drCount = objCount.ExecuteReader
         drCount.Read()
+        Dim conta As Integer = drCount(0)
+        drCount.Close()
         ' A count of exactly 1 means the customer record still exists and is copied from
         ' Anagrafica. Otherwise the fields shown on the form are saved instead.
-        If drCount(0) = 1 Then
+        If conta = 1 Then
 
             Sql = "SELECT * FROM Anagrafica WHERE ID=" & CLIENTE(ComboBox1.SelectedIndex) & ""
             Dim dac2 As MySqlCommand = New MySqlCommand(Sql, objConnection)
@@ -133,7 +135,7 @@ Partial Public Class zVisualRicevutaFiscale
                 intest = "CN"
             End If
 
-            Sql = "UPDATE ClienteRicevutaFiscale SET (Nome=@nome,Via=@via,N=@n,CAP=@cap,Città=@citta,Piva=@piva,CF=@cf,Stato=@stato,Prov=@prov,Intestazione=@intest)  WHERE Fattura=@fattura"
+            Sql = "UPDATE ClienteRicevutaFiscale SET Nome=@nome,Via=@via,N=@n,CAP=@cap,Città=@citta,Piva=@piva,CF=@cf,Stato=@stato,Prov=@prov,Intestazione=@intest  WHERE Fattura=@fattura"
             Dim dac3 As MySqlCommand = New MySqlCommand(Sql, objConnection)
             dac3.Parameters.AddWithValue("@nome", nome)
             dac3.Parameters.AddWithValue("@via", via)
@@ -155,7 +157,7 @@ Partial Public Class zVisualRicevutaFiscale
             Else
                 intest = "CN"
             End If
-            Sql = "UPDATE ClienteRicevutaFiscale SET (Nome=@nome,Via=@via,N=@n,CAP=@cap,Città=@citta,Piva=@piva,CF=@cf,Stato=@stato,Prov=@prov,Intestazione=@intest) WHERE Fattura=@fattura"
+            Sql = "UPDATE ClienteRicevutaFiscale SET Nome=@nome,Via=@via,N=@n,CAP=@cap,Città=@citta,Piva=@piva,CF=@cf,Stato=@stato,Prov=@prov,Intestazione=@intest WHERE Fattura=@fattura"
             Dim dac3 As MySqlCommand = New MySqlCommand(Sql, objConnection)
             dac3.Parameters.AddWithValue("@nome", ComboBox1.Text)
             dac3.Parameters.AddWithValue("@via", TextBox8.Text)
@@ -204,17 +206,17 @@ Partial Public Class zVisualRicevutaFiscale
             If iva = "Esente" Then
                 aliq = 0.0
             End If
-            Sql = "INSERT INTO ContenutoRicevutaFiscale (Fattura,Descrizione,Un,Quantità,PrezzoUni,AliquotaIVA,Sconto) VALUES (@fattura,@una,@quan,@prezz,@sconto,@aliq,@ali)"
+            Sql = "INSERT INTO ContenutoRicevutaFiscale (Fattura,Descrizione,Un,Quantità,PrezzoUni,AliquotaIVA,Sconto) VALUES (@fattura,@desc,@una,@quan,@prezz,@aliq,@sconto)"
 
             Dim dac5 As MySqlCommand = New MySqlCommand(Sql, objConnection)
             dac5.Parameters.AddWithValue("@fattura", CStr(id))
+            dac5.Parameters.AddWithValue("@desc", desc)
             dac5.Parameters.AddWithValue("@una", una)
             dac5.Parameters.AddWithValue("@quan", quan)
             dac5.Parameters.AddWithValue("@prezz", prezz)
             dac5.Parameters.AddWithValue("@sconto", sconto)
-            ' CStr follows the current culture, so a rate of 0.2 is sent as "0,2" under a
-            ' comma-decimal culture.
-            dac5.Parameters.AddWithValue("@aliq", CStr(aliq))
+            ' The rate is passed as a number, so it does not depend on the current culture.
+            dac5.Parameters.AddWithValue("@aliq", aliq)
             dac5.Parameters.AddWithValue("@ali", ali)
             Dim da5 As MySqlDataAdapter = dac5.ExecuteScalar
         Next
@@ -246,6 +248,9 @@ Partial Public Class zVisualRicevutaFiscale
 ' logged.
 errore:
         If Err.Number <> 0 Then
+            If objConnection.State = System.Data.ConnectionState.Open Then
+                objConnection.Close()
+            End If
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & Chr(13) & Chr(10) & "Contattare il Fornitore del Software per segnalare l'errore.")
             ' Each failure appends one line to Error.log in the application folder. The date and
             ' time are not zero-padded.
@@ -264,8 +269,8 @@ errore:
     End Sub
 
     Private Sub TextBox15_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBox15.MouseClick
-        If TextBox12.Text = "0,00" Then
-            TextBox12.Text = ""
+        If TextBox15.Text = "0,00" Then
+            TextBox15.Text = ""
         End If
     End Sub
 
@@ -276,8 +281,8 @@ errore:
     End Sub
 
     Private Sub TextBox16_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBox16.MouseClick
-        If TextBox12.Text = "0,00" Then
-            TextBox12.Text = ""
+        If TextBox16.Text = "0,00" Then
+            TextBox16.Text = ""
         End If
     End Sub
 
@@ -288,8 +293,8 @@ errore:
     End Sub
 
     Private Sub TextBox17_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBox17.MouseClick
-        If TextBox12.Text = "0,00" Then
-            TextBox12.Text = ""
+        If TextBox17.Text = "0,00" Then
+            TextBox17.Text = ""
         End If
     End Sub
 
