@@ -373,10 +373,11 @@ errorHandler:
         End If
 
         ' The order matters: inserisciriga must append the new line before aggiornatotali reads
-        ' the last row.
+        ' the last row; a line it could not add is not counted.
+        Dim righe As Integer = DataGridView1.Rows.Count
         inserisciriga()
 
-        aggiornatotali()
+        If DataGridView1.Rows.Count > righe Then aggiornatotali()
     End Sub
 
     ''' <summary>

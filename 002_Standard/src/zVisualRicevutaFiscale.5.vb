@@ -12,6 +12,7 @@ Partial Public Class zVisualRicevutaFiscale
 
     Private Sub inserisciriga()
         On Error GoTo Gestione
+        Dim Sconto As Double = 1 * TextBox14.Text
         DataGridView1.Rows.Add(1)
 
         Dim Decimali1 As String
@@ -48,10 +49,9 @@ Partial Public Class zVisualRicevutaFiscale
             Decimali1 = ",00"
         End If
 
-        ' Multiplying by 1 turns the discount text into a number before ",00" is appended. An
-        ' empty or non-numeric discount raises an error here, and the row added above stays in the
-        ' grid partly filled.
-        DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value = 1 * TextBox14.Text & Decimali1
+        ' The discount was turned into a number before the row was added, so an empty or
+        ' non-numeric discount raises its error there and no partly filled row stays in the grid.
+        DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value = Sconto & Decimali1
         ' Line amount is quantity times price. Both cells hold text, so the product depends on
         ' late-bound conversion under the current culture, which reads the comma as the decimal
         ' separator.
@@ -192,6 +192,8 @@ Gestione:
 
 Gestione:
         If Err.Number <> 0 Then
+            If Not objDataReader Is Nothing AndAlso Not objDataReader.IsClosed Then objDataReader.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & Chr(13) & "Contattare il Fornitore del Software per segnalare l'errore.")
             File.AppendAllText(Application.StartupPath() & "\Error.log", DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number.ToString() & " Line:" & Erl() & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & Chr(13) & Chr(10))
             Exit Sub
