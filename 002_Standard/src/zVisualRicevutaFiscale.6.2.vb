@@ -172,10 +172,11 @@ errorhandler:
             objConnection.Open()
         End If
 
+        Dim objDataReader As MySqlDataReader = Nothing
         Try
             Dim stringa = "SELECT iva1,iva2,iva3,iva4 FROM IvaRicFisc WHERE IDfattura=" & IDF & ""
             Dim objcommand As New MySqlCommand(stringa, objConnection)
-            Dim objDataReader As MySqlDataReader = objcommand.ExecuteReader
+            objDataReader = objcommand.ExecuteReader
             objDataReader.Read()
             ' DataGridView2 must already hold at least four rows, one per rate.
             DataGridView2.Rows(0).Cells(1).Value = objDataReader(0) & "%"
@@ -185,6 +186,7 @@ errorhandler:
             riempiiva(objDataReader(0), objDataReader(1), objDataReader(2), objDataReader(3))
             objDataReader.Close()
         Catch ex As Exception
+            If objDataReader IsNot Nothing AndAlso Not objDataReader.IsClosed Then objDataReader.Close()
             DataGridView2.Rows(0).Cells(1).Value = FIVA1 & "%"
             DataGridView2.Rows(1).Cells(1).Value = FIVA2 & "%"
             DataGridView2.Rows(2).Cells(1).Value = FIVA3 & "%"
@@ -342,6 +344,7 @@ errorhandler:
 
 errorhandler:
         If Not Err.Number = 0 Then
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim oEventLog As String = Application.StartupPath + "\Error.log"
             File.AppendAllText(oEventLog, _
