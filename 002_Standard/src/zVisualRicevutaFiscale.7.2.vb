@@ -219,6 +219,7 @@ errHandler:
             Dim path As String = (Application.StartupPath & "\Error.log")
             System.IO.File.AppendAllText(path, DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - " & "Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - " & "Descrizione Tecnica: " & Err.Description & vbCrLf)
         End If
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
         Exit Sub
 
     End Sub
@@ -397,6 +398,7 @@ errHandler:
             Dim path As String = (Application.StartupPath & "\Error.log")
             System.IO.File.AppendAllText(path, DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - " & "Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - " & "Descrizione Tecnica: " & Err.Description & vbCrLf)
         End If
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
         Exit Sub
     End Sub
 
