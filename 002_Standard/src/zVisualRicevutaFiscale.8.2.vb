@@ -67,14 +67,15 @@ Partial Public Class zVisualRicevutaFiscale
             objSQLCommand10 = New MySqlCommand(strSQL, objConnection)
             objSQLCommand10.Parameters.AddWithValue("@fattura", objDataReader2(0))
             objDataReader10 = objSQLCommand10.ExecuteReader()
-            objDataReader10.Read()
+            If objDataReader10.Read() Then
 
             ' Shows column 1 when column 12 is "R" or when columns 2 and 3 are both empty.
             ' Otherwise it shows columns 2 and 3 joined by a space.
-            If objDataReader10(12) = "R" Or ((objDataReader10(2)).ToString = "" And (objDataReader10(3)).ToString = "") Then
+            If (objDataReader10(12)).ToString = "R" Or ((objDataReader10(2)).ToString = "" And (objDataReader10(3)).ToString = "") Then
                 DataGridView4.Rows(iii).Cells(4).Value = (objDataReader10(1)).ToString
             Else
                 DataGridView4.Rows(iii).Cells(4).Value = (objDataReader10(2)).ToString & " " & (objDataReader10(3)).ToString
+            End If
             End If
 
             objDataReader10.Close()
@@ -98,6 +99,12 @@ C_Uscito:
         ' inside it.
         If Err.Number <> 0 Then
 Errore_gestito:
+            If objConnection.State = ConnectionState.Open Then
+                objConnection.Close()
+            End If
+            If objConnectionbis.State = ConnectionState.Open Then
+                objConnectionbis.Close()
+            End If
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Name.ToString & vbCrLf &
                 "Contattare il Fornitore del Software per segnalare l'errore.")
 
