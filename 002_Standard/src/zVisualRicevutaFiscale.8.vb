@@ -203,6 +203,9 @@ Errori:
         ' Any nonzero error number counts as True. The log line goes to Error.log beside the
         ' executable, which AppendAllText creates if missing; day, month, hour and minute are not
         ' zero-padded, so minute 7 is written as 7.
+        If objConnection.State = ConnectionState.Open Then
+            objConnection.Close()
+        End If
         If Err.Number Then
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim my_file_data As String = Application.StartupPath & "\Error.log"
@@ -340,22 +343,21 @@ Errori:
                 Dim objCommand2 As MySqlCommand
                 Dim dataReader2 As MySqlDataReader
                 ' dtm.Item(0) is the receipt ID, and ClienteRicevutaFiscale.Fattura holds that ID,
-                ' not the receipt number. Each receipt needs a customer row; without one, reading
-                ' Item below raises an error, control jumps to Errori and the remaining grid rows
-                ' stay empty.
+                ' not the receipt number. A receipt without a customer row keeps its customer cell
+                ' empty.
                 Str = "SELECT * FROM ClienteRicevutaFiscale WHERE Fattura = " & dtm.Item(0) & ""
                 objCommand2 = New MySqlCommand(Str, objConnection)
 
                 dataReader2 = objCommand2.ExecuteReader()
-                dataReader2.Read()
-
+                If dataReader2.Read() Then
 
                 ' Column 12 equal to "R", or a blank surname and name, shows the company name from
                 ' column 1; otherwise surname and name are joined by a space.
-                If dataReader2.Item(12) = "R" Or ((dataReader2.Item(2)).ToString() = "" And (dataReader2.Item(3)).ToString() = "") Then
+                If (dataReader2.Item(12)).ToString() = "R" Or ((dataReader2.Item(2)).ToString() = "" And (dataReader2.Item(3)).ToString() = "") Then
                     DataGridView4.Rows(i).Cells(4).Value = (dataReader2.Item(1)).ToString() ' ragione sociale      
                 Else
                     DataGridView4.Rows(i).Cells(4).Value = (dataReader2.Item(2)).ToString() & " " & (dataReader2.Item(3)).ToString() 'Cognome e Nome
+                End If
                 End If
                 dataReader2.Close()
 
@@ -375,6 +377,12 @@ Errori:
         End If
         Exit Sub
 Errori:
+        If objConnection.State = ConnectionState.Open Then
+            objConnection.Close()
+        End If
+        If objConnectionbis.State = ConnectionState.Open Then
+            objConnectionbis.Close()
+        End If
         If Err.Number Then
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim my_file_data As String = Application.StartupPath & "\Error.log"
