@@ -128,16 +128,21 @@ errtext:
         Dim objSelectCommand3 As New MySqlCommand(SQLSELECTiva, objConnection)
         Dim objReader3 As MySqlDataReader = objSelectCommand3.ExecuteReader()
         Dim stringart As String
-        If countiva > 0 Then
-            Dim j As Integer
-            ' Reads exactly as many rows as the earlier count returned.
-            For j = 0 To countiva - 1
-                objReader3.Read()
-                stringart = (objReader3(0)).ToString
-                ComboBox6.Items.Add(stringart)
-            Next
-            objReader3.Close()
-        End If
+        Try
+            If countiva > 0 Then
+                Dim j As Integer
+                ' Reads exactly as many rows as the earlier count returned.
+                For j = 0 To countiva - 1
+                    objReader3.Read()
+                    stringart = (objReader3(0)).ToString
+                    ComboBox6.Items.Add(stringart)
+                Next
+                objReader3.Close()
+            End If
+        Finally
+            If Not objReader3.IsClosed Then objReader3.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
+        End Try
         If objConnection.State = ConnectionState.Open Then
             objConnection.Close()
         End If
