@@ -12,8 +12,8 @@ Partial Public Class zVisualPreventivo
 
     ''' <summary>
     ''' Rewrites an existing quote. It finds the quote's ID, updates the header, recopies the issuer
-    ''' and customer blocks, replaces every line from the grid, then logs. No transaction is opened,
-    ''' so an error part-way leaves the statements already run applied.
+    ''' and customer blocks, replaces every line from the grid, then logs. Only the line replacement
+    ''' runs in a transaction, so an error part-way leaves the statements before it applied.
     ''' </summary>
     Private Sub emettifattura()
         On Error GoTo errorEMETTIFATTURA
@@ -59,6 +59,7 @@ Partial Public Class zVisualPreventivo
 
 
         Dim myCommand As New MySqlCommand
+        Dim trans As MySqlTransaction = Nothing
 
         objConnection.Open()
 
@@ -122,7 +123,7 @@ Partial Public Class zVisualPreventivo
         myCmd3 = New MySqlCommand(mySQLcomando4, objConnection)
         myCmd3.Parameters.AddWithValue("@Numero", ComboBox7.Text)
         myCmd3.Parameters.AddWithValue("@Mese", ComboBox9.Text)
-        myCmd3.Parameters.AddWithValue("@Anno", ComboBox9.Text)
+        myCmd3.Parameters.AddWithValue("@Anno", ComboBox1.Text)
         myCmd3.Parameters.AddWithValue("@Pagamento", ComboBox4.Text)
         myCmd3.Parameters.AddWithValue("@ST", TextBox15.Text)
         myCmd3.Parameters.AddWithValue("@SIN", TextBox16.Text)
@@ -248,10 +249,13 @@ Partial Public Class zVisualPreventivo
         Dim mySQLcomando7, mySQLcomando8 As String
 
 
-        ' The grid is taken as the complete set of lines. Rows no longer in it are dropped. If the
-        ' loop below fails, the quote keeps only the lines inserted before the error.
+        ' The grid is taken as the complete set of lines. Rows no longer in it are dropped. A
+        ' transaction wraps the delete and the inserts, so if the loop below fails the quote keeps
+        ' its lines.
+        trans = objConnection.BeginTransaction()
         mySQLcomando7 = "DELETE FROM ContenutoPreventivo WHERE Fattura=" & IDFATTURA & ""
         myCmd7 = New MySqlCommand(mySQLcomando7, objConnection)
+        myCmd7.Transaction = trans
         mysqldataadapter7 = myCmd7.ExecuteScalar()
 
         Dim mySQLcomando10 As String
@@ -272,26 +276,25 @@ Partial Public Class zVisualPreventivo
             IVA = DataGridView1.Rows(k).Cells(6).Value
             NOMINATIVO = DataGridView1.Rows(k).Cells(7).Value
 
-            ' Only "4", "10", "20" and "Esente" set the rate. Any other text keeps the rate from
-            ' the previous row, or 0 on the first row. For example, "22" following a "10" row is
-            ' stored as 0.1.
-            If IVA = "4" Then ALIQUOTAIVA = 0.04
-            If IVA = "10" Then ALIQUOTAIVA = 0.1
-            If IVA = "20" Then ALIQUOTAIVA = 0.2
-            If IVA = "Esente" Then ALIQUOTAIVA = 0.0
+            ' A numeric rate is taken as a percentage: "22" is stored as 0.22. "Esente" and an
+            ' empty cell give 0.
+            If IsNumeric(IVA) Then ALIQUOTAIVA = CDbl(IVA) / 100 Else ALIQUOTAIVA = 0.0
 
             mySqlComando = "INSERT INTO ContenutoPreventivo (Fattura,Descrizione,Un,Quantità,PrezzoUni,AliquotaIVA,Sconto) VALUES (" & IDFATTURA & ",@Descrizione,@Un,@Quantita,@PrezzoUni,@AliquotaIVA,@Sconto)"
             myCmd = New MySqlCommand(mySqlComando, objConnection)
+            myCmd.Transaction = trans
             myCmd.Parameters.AddWithValue("@Descrizione", DESCRIZIONE)
             myCmd.Parameters.AddWithValue("@Un", UNITAMISURA)
             myCmd.Parameters.AddWithValue("@Quantita", PUNITARIO)
             myCmd.Parameters.AddWithValue("@PrezzoUni", SCONTO)
-            ' CStr follows the current culture, so under an Italian locale 0.1 is sent as "0,1".
-            myCmd.Parameters.AddWithValue("@AliquotaIVA", CStr(ALIQUOTAIVA))
+            ' Sent as a Double, so the current culture does not change the value.
+            myCmd.Parameters.AddWithValue("@AliquotaIVA", ALIQUOTAIVA)
             myCmd.Parameters.AddWithValue("@Sconto", NOMINATIVO)
 
             mysqldataadapter = myCmd.ExecuteScalar()
         Next
+        trans.Commit()
+        trans = Nothing
 
         ' The connection stays open through this method, so normally this is a no-op.
         If objConnection.State = ConnectionState.Closed Then objConnection.Open()
@@ -314,6 +317,8 @@ Partial Public Class zVisualPreventivo
 ' hour:minute in that line are also unpadded.
 errorEMETTIFATTURA:
         If Err.Number <> 0 Then
+            If trans IsNot Nothing Then trans.Rollback()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " + Me.Name.ToString + vbCrLf + "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim PATCHERRORAPP As String = Application.StartupPath + "\Error.log"
 
