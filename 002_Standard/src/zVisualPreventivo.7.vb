@@ -79,7 +79,9 @@ errHandler:
     End Sub
 
     Private Sub ComboBox7_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboBox7.SelectedIndexChanged
-        caricadatifattura()
+        If ComboBox7.SelectedIndex <> -1 Then
+            caricadatifattura()
+        End If
     End Sub
 
     Private Sub caricadatifattura()
@@ -114,6 +116,7 @@ errHandler:
             riempiiva(DataReaderX(0), DataReaderX(1), DataReaderX(2), DataReaderX(3))
             DataReaderX.Close()
         Catch ex As Exception
+            If DataReaderX IsNot Nothing AndAlso Not DataReaderX.IsClosed Then DataReaderX.Close()
             DataGridView2.Rows(0).Cells(1).Value = FIVA1 & "%"
             DataGridView2.Rows(1).Cells(1).Value = FIVA2 & "%"
             DataGridView2.Rows(2).Cells(1).Value = FIVA3 & "%"
@@ -306,8 +309,8 @@ errHandler:
         DataReader2.Read()
         Dim ctotale As Integer = DataReader2(0)
         ' Rows.Add(count) creates blank rows that the loop then fills by index. A count of zero
-        ' makes Rows.Add raise, and control lands in errHandler.
-        DataGridView1.Rows.Add(ctotale)
+        ' adds no rows.
+        If ctotale > 0 Then DataGridView1.Rows.Add(ctotale)
         DataReader2.Close()
 
         sQuery = "SELECT * FROM ContenutoPreventivo WHERE Fattura=" & IDF & ""
