@@ -59,7 +59,9 @@ Partial Public Class zVisualPreventivo
         ' font. Without a logo, the text starts at the top in 11-point bold.
         If System.IO.File.Exists(nomelogo) = True Then
 
-            e.Graphics.DrawImage(Image.FromFile(nomelogo), 40, 10, 200, 100)
+            Dim logo As Image = Image.FromFile(nomelogo)
+            e.Graphics.DrawImage(logo, 40, 10, 200, 100)
+            logo.Dispose()
 
             z = objSQLRead.Item(1).ToString
             e.Graphics.DrawString(z, newFont5, Brushes.Black, 40, 111)
@@ -639,6 +641,16 @@ EsciDati:
             REM fine della scrittura della riga di errore
 
         End If
+
+        If objSQLRead IsNot Nothing AndAlso Not objSQLRead.IsClosed Then objSQLRead.Close()
+        If (objConnection.State = ConnectionState.Open) Then objConnection.Close()
+
+        If newFont IsNot Nothing Then newFont.Dispose()
+        If newFont1 IsNot Nothing Then newFont1.Dispose()
+        If newFont2 IsNot Nothing Then newFont2.Dispose()
+        If newFont3 IsNot Nothing Then newFont3.Dispose()
+        If newFont4 IsNot Nothing Then newFont4.Dispose()
+        If newFont5 IsNot Nothing Then newFont5.Dispose()
 
     End Sub
 
