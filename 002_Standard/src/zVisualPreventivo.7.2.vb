@@ -29,7 +29,7 @@ Partial Public Class zVisualPreventivo
         Dim aliquota As Integer
         Dim j As Integer
 
-        ' Any error from here on jumps to gestisci and skips the closing steps below.
+        ' Any error from here on jumps to gestisci, which closes the readers and the connection.
         On Error GoTo gestisci
 
         esportazione = New MySqlCommand
@@ -61,7 +61,7 @@ Partial Public Class zVisualPreventivo
         riga = reader.Item(0)
         ' Adds as many empty rows as the count query returned; the loop below fills exactly that
         ' many, so count and row set must agree.
-        DataGridView1.Rows.Add(riga)
+        If riga > 0 Then DataGridView1.Rows.Add(riga)
         ' One summary row per VAT rate, indexed 0 to 3 in the same order as FIVA1..FIVA4.
         DataGridView2.Rows.Add(4)
         ' A single grand total row: column 0 sums discounts, column 1 sums line totals.
@@ -200,6 +200,9 @@ Partial Public Class zVisualPreventivo
 
         Exit Sub
 gestisci:
+        If readerss IsNot Nothing AndAlso Not readerss.IsClosed Then readerss.Close()
+        If reader IsNot Nothing AndAlso Not reader.IsClosed Then reader.Close()
+        If (objConnection.State = ConnectionState.Open) Then objConnection.Close()
         If Err.Number <> 0 Then
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & _
                    vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
@@ -410,6 +413,9 @@ gestisci:
 
         Exit Sub
 gestisci:
+        If readerss IsNot Nothing AndAlso Not readerss.IsClosed Then readerss.Close()
+        If reader IsNot Nothing AndAlso Not reader.IsClosed Then reader.Close()
+        If (objConnection.State = ConnectionState.Open) Then objConnection.Close()
         If Err.Number <> 0 Then
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & _
                    vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
