@@ -9,10 +9,10 @@ Partial Public Class VisualPreventivo
     Private Sub RiempicomboIVA(ByVal IDF As Integer) 'qui carica l'IVA!
         If objConnection.State = ConnectionState.Closed Then objConnection.Open()
 
+        Dim DR As OleDb.OleDbDataReader = Nothing
         Try
             Dim query As String = "SELECT iva1,iva2,iva3,iva4 FROM IvaPreventivi WHERE IDfattura=" & IDF & ""
             Dim Comando As New OleDb.OleDbCommand(query, objConnection)
-            Dim DR As OleDb.OleDbDataReader
             DR = Comando.ExecuteReader
             DR.Read()
             DataGridView2.Rows(0).Cells(1).Value = DR(0) & "%"
@@ -23,6 +23,7 @@ Partial Public Class VisualPreventivo
             DR.Close()
 
         Catch ex As Exception
+            If DR IsNot Nothing AndAlso Not DR.IsClosed Then DR.Close()
 
             DataGridView2.Rows(0).Cells(1).Value = FIVA1 & "%"
             DataGridView2.Rows(1).Cells(1).Value = FIVA2 & "%"
@@ -232,8 +233,8 @@ ERR_Handler:
         DR = c2.ExecuteReader
         DR.Read()
         righe = DR(0)
-        ' Rows.Add with a count of 0 throws, so a quote with no lines jumps to the error handler.
-        DataGridView1.Rows.Add(righe)
+        ' A quote with no lines adds no rows.
+        If righe > 0 Then DataGridView1.Rows.Add(righe)
         DR.Close()
 
         Dim i As Integer
