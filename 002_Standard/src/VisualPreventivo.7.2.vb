@@ -34,10 +34,9 @@ Partial Public Class VisualPreventivo
         objdatareader = objcomm.ExecuteReader
         objdatareader.Read()
         numerorighe = CInt(objdatareader(0))
-        ' Rows.Add(count) throws when count is below 1, so a quote with no lines goes straight to
-        ' errorHandler. Rows are addressed from index 0, so the grids must be empty before this
-        ' runs.
-        DataGridView1.Rows.Add(numerorighe)
+        ' A quote with no lines adds no rows. Rows are addressed from index 0, so the grids must
+        ' be empty before this runs.
+        If numerorighe > 0 Then DataGridView1.Rows.Add(numerorighe)
         ' There is one totals row for each of FIVA1 to FIVA4, in the order of rigaiva 0 to 3.
         ' DataGridView3 holds the single grand-total row.
         DataGridView2.Rows.Add(4)
