@@ -55,12 +55,12 @@ Partial Public Class VisualPreventivo
         riga1.Close()
         ' OleDb ignores parameter names and binds by position, so the AddWithValue calls must
         ' follow the order of the ? marks.
-        query1 = "UPDATE Preventivi SET (Numero=?,Giorno=?,Mese=?,Anno=?,Pagamento=?,ST=?,SIN=?,SIM=?) WHERE ID=?"
+        query1 = "UPDATE Preventivi SET Numero=?,Giorno=?,Mese=?,Anno=?,Pagamento=?,ST=?,SIN=?,SIM=? WHERE ID=?"
         comando = New OleDbCommand(query1, objConnection) 'Aggiorno i dati del Preventivo
         comando.Parameters.AddWithValue("@Numero", CInt(ComboBox7.Text))
         comando.Parameters.AddWithValue("@Giorno", GIORNO)
         comando.Parameters.AddWithValue("@Mese", CInt(ComboBox9.Text))
-        comando.Parameters.AddWithValue("@Anno", CInt(ComboBox9.Text))
+        comando.Parameters.AddWithValue("@Anno", CInt(ComboBox1.Text))
         comando.Parameters.AddWithValue("@Pagamento", ComboBox4.Text)
         comando.Parameters.AddWithValue("@ST", TextBox15.Text)
         comando.Parameters.AddWithValue("@SIN", TextBox16.Text)
@@ -89,7 +89,7 @@ Partial Public Class VisualPreventivo
 
         riga.Close() 'Chiudo il lettore
 
-        query1 = "UPDATE IntestazionePreventivo SET (Nome=?,Via=?,N=?,CAP=?,Citta=?,Stato=?,Piva=?,CF=?,Reg=?,Logo=?) WHERE Fattura=?"
+        query1 = "UPDATE IntestazionePreventivo SET Nome=?,Via=?,N=?,CAP=?,Citta=?,Stato=?,Piva=?,CF=?,Reg=?,Logo=? WHERE Fattura=?"
         comando3 = New OleDbCommand(query1, objConnection) 'Sovrascrivo l'intestazione del Preventivo
         comando3.Parameters.AddWithValue("@Nome", Descr)
         comando3.Parameters.AddWithValue("@Via", ABI)
@@ -137,7 +137,7 @@ Partial Public Class VisualPreventivo
             Else
                 xRec = "CN"
             End If
-            query = "UPDATE ClientePreventivo SET (Nome=?,Via=?,N=?,CAP=?,Città=?,Piva=?,CF=?,Stato=?,Prov=?,Intestazione=?)  WHERE Fattura=?"
+            query = "UPDATE ClientePreventivo SET Nome=?,Via=?,N=?,CAP=?,Città=?,Piva=?,CF=?,Stato=?,Prov=?,Intestazione=?  WHERE Fattura=?"
             comando5 = New OleDbCommand(query, objConnection) 'Sovrascrivo la Generalita del Cliente
             comando5.Parameters.AddWithValue("@Nome", Descr)
             comando5.Parameters.AddWithValue("@Via", ABI)
@@ -160,7 +160,7 @@ Partial Public Class VisualPreventivo
             Else
                 xRec = "CN"
             End If
-            query = "UPDATE ClientePreventivo SET (Nome=?,Via=?,N=?,CAP=?,Città=?,Piva=?,CF=?,Stato=?,Prov=?,Intestazione=?) WHERE Fattura=?"
+            query = "UPDATE ClientePreventivo SET Nome=?,Via=?,N=?,CAP=?,Città=?,Piva=?,CF=?,Stato=?,Prov=?,Intestazione=? WHERE Fattura=?"
             comando5 = New OleDbCommand(query, objConnection) 'Sovrascrivo la Generalita del Cliente
             comando5.Parameters.AddWithValue("@Nome", ComboBox1.Text)
             comando5.Parameters.AddWithValue("@Via", TextBox8.Text)
@@ -198,20 +198,9 @@ Partial Public Class VisualPreventivo
             xIVA = DataGridView1.Rows(indice).Cells(4).Value
             xSc = DataGridView1.Rows(indice).Cells(6).Value
             percIVA = DataGridView1.Rows(indice).Cells(7).Value
-            ' Only "4", "10", "20" and "Esente" set the rate. Any other value keeps the rate
-            ' of the previous row, which is 0 before the first row.
-            If xSc = "4" Then
-                ricevuta = 0.04
-            End If
-            If xSc = "10" Then
-                ricevuta = 0.1
-            End If
-            If xSc = "20" Then
-                ricevuta = 0.2
-            End If
-            If xSc = "Esente" Then
-                ricevuta = 0
-            End If
+            ' A numeric rate is taken as a percentage: "22" is stored as 0.22. "Esente" and an
+            ' empty cell give 0.
+            If IsNumeric(xSc) Then ricevuta = CDbl(xSc) / 100 Else ricevuta = 0
             query = "INSERT INTO ContenutoPreventivo (Fattura,Descrizione,Un,Quantità,PrezzoUni,AliquotaIVA,Sconto) VALUES (?,?,?,?,?,?,?)" 'Creo il comando di inserimento del contenuto del Preventivo
             comando = New OleDbCommand(query, objConnection) 'Creo il comando
             comando.Parameters.AddWithValue("@Fattura", NumFattura)
@@ -219,9 +208,8 @@ Partial Public Class VisualPreventivo
             comando.Parameters.AddWithValue("@Un", If(DescrPrev, String.Empty))
             comando.Parameters.AddWithValue("@Quantita", If(pre_uni, String.Empty))
             comando.Parameters.AddWithValue("@PrezzoUni", If(xIVA, String.Empty))
-            ' CStr follows the current culture, so 0.1 is written as "0,1" where the comma is
-            ' the decimal separator.
-            comando.Parameters.AddWithValue("@AliquotaIVA", CStr(ricevuta))
+            ' Sent as a Double, so the current culture does not change the value.
+            comando.Parameters.AddWithValue("@AliquotaIVA", ricevuta)
             comando.Parameters.AddWithValue("@Sconto", If(percIVA, String.Empty))
             risposta = comando.ExecuteScalar()
         Next
@@ -255,6 +243,7 @@ Partial Public Class VisualPreventivo
 ' from failure.
 Errore:
         If Err.Number <> 0 Then
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             ' AppendAllText creates Error.log in the startup folder if it does not exist.
             Dim percorso As String = Application.StartupPath & "\Error.log"
@@ -452,7 +441,9 @@ Errore:
     ''' Every change of the selected number reloads the quote into the form.
     ''' </summary>
     Private Sub ComboBox7_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox7.SelectedIndexChanged
-        caricadatifattura()
+        If ComboBox7.SelectedIndex <> -1 Then
+            caricadatifattura()
+        End If
     End Sub
 
     ''' <summary>
