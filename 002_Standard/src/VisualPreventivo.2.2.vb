@@ -232,7 +232,7 @@ gestione:
         If objConnection.State = ConnectionState.Closed Then
             objConnection.Open()
         End If
-        Query = "SELECT * FROM Anagrafica WHERE ID=" & CLIENTE(ComboBox1.SelectedIndex) & ""
+        Query = "SELECT * FROM Anagrafica WHERE ID=" & CLIENTE(ComboBox8.SelectedIndex) & ""
         objCommand = New OleDbCommand(Query, objConnection)
         objReader = objCommand.ExecuteReader
         objReader.Read()
@@ -312,6 +312,7 @@ gestione:
         End If
 
         PrintPreviewDialog1.ShowDialog()
+        PrintPreviewDialog1.Dispose()
 
     End Sub
 
