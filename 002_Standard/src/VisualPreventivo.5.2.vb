@@ -44,11 +44,11 @@ Partial Public Class VisualPreventivo
         numfattura = readernumfattura.Item(0)
         readernumfattura.Close()
         'PARTE PER AGGIORNARE IL NUMERO FATTURA
-        sqlfattura = "UPDATE Preventivi SET (Numero=?,Giorno=" & GIORNO & ",Mese=?,Anno=?,Pagamento=?,ST=?,SIN=?,SIM=?) WHERE ID=" & numfattura & ""
+        sqlfattura = "UPDATE Preventivi SET Numero=?,Giorno=" & GIORNO & ",Mese=?,Anno=?,Pagamento=?,ST=?,SIN=?,SIM=? WHERE ID=" & numfattura & ""
         commandoquoterichiesta = New OleDb.OleDbCommand(sqlfattura, objConnection)
         commandoquoterichiesta.Parameters.AddWithValue("?", ComboBox7.Text)
         commandoquoterichiesta.Parameters.AddWithValue("?", ComboBox9.Text)
-        commandoquoterichiesta.Parameters.AddWithValue("?", ComboBox9.Text)
+        commandoquoterichiesta.Parameters.AddWithValue("?", ComboBox1.Text)
         commandoquoterichiesta.Parameters.AddWithValue("?", ComboBox4.Text)
         commandoquoterichiesta.Parameters.AddWithValue("?", TextBox15.Text)
         commandoquoterichiesta.Parameters.AddWithValue("?", TextBox16.Text)
@@ -72,7 +72,7 @@ Partial Public Class VisualPreventivo
         readerditta.Close()
         ' The shop data is copied into the quote's own heading row, so the saved quote keeps the
         ' heading as it was at save time.
-        sqlfattura = "UPDATE IntestazionePreventivo SET (Nome=?,Via=?,N=?,CAP=?,Citta=?,Stato=?,Piva=?,CF=?,Reg=?,Logo=?) WHERE Fattura=" & numfattura & ""
+        sqlfattura = "UPDATE IntestazionePreventivo SET Nome=?,Via=?,N=?,CAP=?,Citta=?,Stato=?,Piva=?,CF=?,Reg=?,Logo=? WHERE Fattura=" & numfattura & ""
         commandoditta = New OleDb.OleDbCommand(sqlfattura, objConnection)
         commandoditta.Parameters.AddWithValue("?", NomeDitta)
         commandoditta.Parameters.AddWithValue("?", via)
@@ -86,7 +86,7 @@ Partial Public Class VisualPreventivo
         commandoditta.Parameters.AddWithValue("?", logo)
         adapdatiditta = commandoditta.ExecuteScalar()
         'PARTE PER CONTROLLARE SE L'UTENTE HA SELEZIONATO UN CLIENTE AUTOMATICO O NO
-        sqlfattura = "SELECT count(*) FROM Anagrafica WHERE ID=" & CLIENTE(ComboBox1.SelectedIndex) & ""
+        sqlfattura = "SELECT count(*) FROM Anagrafica WHERE ID=" & CLIENTE(ComboBox8.SelectedIndex) & ""
         comandoreadercli = New OleDb.OleDbCommand(sqlfattura, objConnection)
         readercliente = comandoreadercli.ExecuteReader
         readercliente.Read()
@@ -95,7 +95,7 @@ Partial Public Class VisualPreventivo
 
             ' Fields are read by column position. Column 31 goes to the Prov parameter, and column
             ' 11 goes to Stato.
-            sqlfattura = "SELECT * FROM Anagrafica WHERE ID=" & CLIENTE(ComboBox1.SelectedIndex) & ""
+            sqlfattura = "SELECT * FROM Anagrafica WHERE ID=" & CLIENTE(ComboBox8.SelectedIndex) & ""
             commandocliente = New OleDb.OleDbCommand(sqlfattura, objConnection)
             readerrubrica = commandocliente.ExecuteReader
             readerrubrica.Read()
@@ -119,7 +119,7 @@ Partial Public Class VisualPreventivo
             Else
                 intclifatt = "CN"
             End If
-            sqlfattura = "UPDATE ClientePreventivo SET (Nome=?,Via=?,N=?,CAP=?,Città=?,Piva=?,CF=?,Stato=?,Prov=?,Intestazione=?)  WHERE Fattura=" & numfattura & ""
+            sqlfattura = "UPDATE ClientePreventivo SET Nome=?,Via=?,N=?,CAP=?,Città=?,Piva=?,CF=?,Stato=?,Prov=?,Intestazione=?  WHERE Fattura=" & numfattura & ""
             commandoclientepreventivo = New OleDb.OleDbCommand(sqlfattura, objConnection)
             commandoclientepreventivo.Parameters.AddWithValue("?", NomeDitta)
             commandoclientepreventivo.Parameters.AddWithValue("?", via)
@@ -146,7 +146,7 @@ Partial Public Class VisualPreventivo
                 IntClients = "CN"
             End If
 
-            sqlfattura = "UPDATE ClientePreventivo SET (Nome=?,Via=?,N=?,CAP=?,Città=?,Piva=?,CF=?,Stato=?,Prov=?,Intestazione=?) WHERE Fattura=" & numfattura & ""
+            sqlfattura = "UPDATE ClientePreventivo SET Nome=?,Via=?,N=?,CAP=?,Città=?,Piva=?,CF=?,Stato=?,Prov=?,Intestazione=? WHERE Fattura=" & numfattura & ""
             commandoclientepreventivo = New OleDb.OleDbCommand(sqlfattura, objConnection)
             commandoclientepreventivo.Parameters.AddWithValue("?", ComboBox1.Text)
             commandoclientepreventivo.Parameters.AddWithValue("?", TextBox8.Text)
@@ -176,20 +176,17 @@ Partial Public Class VisualPreventivo
             prezzovendita = DataGridView1.Rows(i).Cells(4).Value
             aliq = DataGridView1.Rows(i).Cells(6).Value
             sconto = DataGridView1.Rows(i).Cells(7).Value
-            ' Only "4", "10", "20" and "Esente" set the rate. Any other text keeps the rate of the
-            ' previous row, or 0 on the first row.
-            If aliq = "4" Then PERCIVA = 0.04
-            If aliq = "10" Then PERCIVA = 0.1
-            If aliq = "20" Then PERCIVA = 0.2
-            If aliq = "Esente" Then PERCIVA = 0
-            ' PERCIVA is turned into text using the current culture. For example, 0.1 becomes
-            ' '0,1' under Italian settings.
-            sqlfattura = "INSERT INTO ContenutoPreventivo (Fattura,Descrizione,Un,Quantità,PrezzoUni,AliquotaIVA,Sconto) VALUES (" & numfattura & ",?,?,?,?,'" & PERCIVA & "',?)"
+            ' A numeric rate is taken as a percentage: "22" is stored as 0.22. "Esente" and an
+            ' empty cell give 0.
+            If IsNumeric(aliq) Then PERCIVA = CDbl(aliq) / 100 Else PERCIVA = 0
+            ' PERCIVA is passed as a number, so the current culture does not affect it.
+            sqlfattura = "INSERT INTO ContenutoPreventivo (Fattura,Descrizione,Un,Quantità,PrezzoUni,AliquotaIVA,Sconto) VALUES (" & numfattura & ",?,?,?,?,?,?)"
             commandocontenuto = New OleDb.OleDbCommand(sqlfattura, objConnection)
             commandocontenuto.Parameters.AddWithValue("?", Descrizione)
             commandocontenuto.Parameters.AddWithValue("?", unit)
             commandocontenuto.Parameters.AddWithValue("?", quantita)
             commandocontenuto.Parameters.AddWithValue("?", prezzovendita)
+            commandocontenuto.Parameters.AddWithValue("?", PERCIVA)
             commandocontenuto.Parameters.AddWithValue("?", sconto)
             adapcontenuto = commandocontenuto.ExecuteScalar()
         Next i
@@ -214,6 +211,7 @@ Partial Public Class VisualPreventivo
 ' The normal path also runs into this label. Err.Number is then 0, so nothing is shown or logged.
 Errore:
         If Err.Number <> 0 Then
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
 
             ' Errors are appended to Error.log in the application's startup folder. The date is
@@ -235,8 +233,8 @@ Errore:
     End Sub
 
     Private Sub TextBox15_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBox15.MouseClick
-        ' Only the exact text "0,00" is cleared. Any other value in TextBox12 is kept.
-        If TextBox12.Text = "0,00" Then TextBox12.Text = ""
+        ' Only the exact text "0,00" is cleared. Any other value is kept.
+        If TextBox15.Text = "0,00" Then TextBox15.Text = ""
         Return
     End Sub
 
@@ -249,7 +247,7 @@ Errore:
     End Sub
 
     Private Sub TextBox16_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBox16.MouseClick
-        If TextBox12.Text = "0,00" Then TextBox12.Text = ""
+        If TextBox16.Text = "0,00" Then TextBox16.Text = ""
         Return
     End Sub
 
@@ -262,7 +260,7 @@ Errore:
     End Sub
 
     Private Sub TextBox17_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBox17.MouseClick
-        If TextBox12.Text = "0,00" Then TextBox12.Text = ""
+        If TextBox17.Text = "0,00" Then TextBox17.Text = ""
         Return
     End Sub
 
