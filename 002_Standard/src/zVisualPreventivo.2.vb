@@ -89,6 +89,7 @@ Canc1:
         ' The normal path also falls through here with Err.Number 0 and skips the error report.
         If Err.Number <> 0 Then GoTo Canc2 Else GoTo Canc3
 Canc2:
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
         MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
         ' True appends to Error.log in the startup folder.
         Dim objWriter As New System.IO.StreamWriter(Application.StartupPath & "\Error.log", True)
@@ -115,6 +116,7 @@ Canc3:
         ' An empty setting leaves the document on the default printer.
         If Principale.TextBox8.Text <> "" Then PrintPreviewDialog1.Document.PrinterSettings.PrinterName = Principale.TextBox8.Text
         PrintPreviewDialog1.ShowDialog()
+        PrintPreviewDialog1.Dispose()
     End Sub
 
 End Class
