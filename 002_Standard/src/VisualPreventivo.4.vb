@@ -104,6 +104,7 @@ Partial Public Class VisualPreventivo
         Exit Sub
 errlabel:
         If Err.Number <> 0 Then
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             ' Each error adds one line to Error.log in the program folder, with the date, the hour
             ' and minute, the error number, Erl and the description.
@@ -161,6 +162,7 @@ errlabel:
         Exit Sub
 errlabel:
         If Err.Number <> 0 Then
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             File.AppendAllText(Application.StartupPath & "\Error.log", Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Erl() & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description() & vbCrLf)
         Else
@@ -339,9 +341,9 @@ errlabel:
         Dim misura As Double
 
         prezzo = TextBox14.Text
-        misura = TextBox12.Text
+        misura = TextBox12.Text * TextBox10.Text
 
-        ' Here the price is checked against the measure alone.
+        ' Same check as in the text boxes: the price against the measure times the quantity.
         If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And prezzo <= misura Then
             Button5.Enabled = True
         Else
@@ -355,7 +357,7 @@ errlabel:
         Dim misura As Double
 
         prezzo = TextBox14.Text
-        misura = TextBox12.Text
+        misura = TextBox12.Text * TextBox10.Text
 
         If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And prezzo <= misura Then
             Button5.Enabled = True
@@ -388,11 +390,12 @@ errlabel:
             Button6.Enabled = False
         End If
         ' Rows are added first and totals updated second, because aggiornatotali reads the row
-        ' that was added last.
+        ' that was added last. A line that inserisciriga could not add leaves the totals.
+        Dim righe As Integer = DataGridView1.Rows.Count
         inserisciriga()
 
         'AGGIORNAMENTO TOTALI
-        aggiornatotali()
+        If DataGridView1.Rows.Count > righe Then aggiornatotali()
 
     End Sub
 
