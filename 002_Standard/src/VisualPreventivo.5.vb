@@ -6,9 +6,10 @@ Partial Public Class VisualPreventivo
 
     Private Sub inserisciriga()
         On Error GoTo L0
-        ' The row is added before any value is read, so an error further down jumps to L0 and
-        ' leaves this row partly filled in the grid.
-        DataGridView1.Rows.Add(1)
+        ' The row is added before any value is read; an error further down jumps to L0, which
+        ' takes this row out of the grid again.
+        Dim NuovaRiga As Integer = -1
+        NuovaRiga = DataGridView1.Rows.Add(1)
         Dim ZEROPERCENTO
         ' Split yields one more element than there are commas, so a bound of 1 means the price has
         ' exactly one comma and is kept as typed. Otherwise ",00" is appended, e.g. "12" becomes
@@ -50,6 +51,7 @@ Partial Public Class VisualPreventivo
         DataGridView1.Rows.Item(DataGridView1.Rows.Count - 1).Cells(8).Value = importo + (importo * (DataGridView1.Rows.Item(DataGridView1.Rows.Count - 1).Cells(6).Value / 100))
 L0:
         If Err.Number Then
+            If NuovaRiga >= 0 Then DataGridView1.Rows.RemoveAt(NuovaRiga)
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             File.AppendAllText(Application.StartupPath & "\Error.log", Now.Day.ToString & "/" & Now.Month.ToString & "/" & Now.Year.ToString & " Ora:" & Now.Hour & ":" & Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
         Else
@@ -161,7 +163,7 @@ L0:
         oResultCommand.Parameters.AddWithValue("?", stPremio)
         oResultReader = oResultCommand.ExecuteReader()
         ' The result of Read is not checked. If no material matches, Item raises an error and
-        ' control jumps to L0 before the reader and the connection are closed.
+        ' control jumps to L0, which closes the reader and the connection.
         oResultReader.Read()
         ' Indexes 1 and 5 depend on the column order of Materiale returned by SELECT *.
         TextBox11.Text = oResultReader.Item(1).ToString
@@ -170,6 +172,8 @@ L0:
         If objConnection.State = ConnectionState.Open Then objConnection.Close()
 L0:
         If Err.Number Then
+            If oResultReader IsNot Nothing AndAlso Not oResultReader.IsClosed Then oResultReader.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             File.AppendAllText(Application.StartupPath & "\Error.log", Now.Day.ToString & "/" & Now.Month.ToString & "/" & Now.Year.ToString & " Ora:" & Now.Hour & ":" & Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
         Else
