@@ -100,7 +100,7 @@ ErrorHandler:
 
 
     Private Sub ComboBox7_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox7.SelectedIndexChanged
-        Call caricadatifattura()
+        If ComboBox7.SelectedIndex <> -1 Then Call caricadatifattura()
 
     End Sub
 
@@ -121,12 +121,13 @@ ErrorHandler:
             objConnection.Open()
         End If
 
+        Dim objDataReader5 As System.Data.OleDb.OleDbDataReader = Nothing
         Try
             Dim comm5 As System.Data.OleDb.OleDbCommand
             Dim sSql4
             sSql4 = "SELECT iva1,iva2,iva3,iva4 FROM IvaPreventivi WHERE IDfattura=" & IDF & ""
             comm5 = New System.Data.OleDb.OleDbCommand(sSql4, objConnection)
-            Dim objDataReader5 As System.Data.OleDb.OleDbDataReader = comm5.ExecuteReader()
+            objDataReader5 = comm5.ExecuteReader()
             ' If the quote has no IvaPreventivi row, Read returns False and reading a column
             ' throws, so the Catch below shows the FIVA1..FIVA4 rates instead.
             objDataReader5.Read()
@@ -141,6 +142,7 @@ ErrorHandler:
             objDataReader5.Close()
 
         Catch ex As Exception
+            If objDataReader5 IsNot Nothing AndAlso Not objDataReader5.IsClosed Then objDataReader5.Close()
 
             DataGridView2.Rows(0).Cells(1).Value = FIVA1 & "%"
             DataGridView2.Rows(1).Cells(1).Value = FIVA2 & "%"
