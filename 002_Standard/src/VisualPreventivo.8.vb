@@ -81,6 +81,7 @@ Err_:
         ' Err_ is also reached by falling through after a normal run, so it reports only when
         ' Err.Number is set.
         If Err.Number <> 0 Then
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString() & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             AppendAllText(String.Concat(Application.StartupPath, "\Error.log"), (Date.Now.Day.ToString & ("/" & (Date.Now.Month.ToString & ("/" & (Date.Now.Year.ToString & (" Ora:" & (Date.Now.Hour & (":" & (Date.Now.Minute & (" - Error Number: " & (Err.Number & (" Line:" & (Erl() & (" in Form " & (Me.Name.ToString & (" - Descrizione Tecnica: " & (Err.Description & vbCrLf))))))))))))))))))
         Else
@@ -304,6 +305,7 @@ Err_:
 
 Err_:
         If Err.Number <> 0 Then
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString() & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             AppendAllText(String.Concat(Application.StartupPath, "\Error.log"), (Date.Now.Day.ToString & ("/" & (Date.Now.Month.ToString & ("/" & (Date.Now.Year.ToString & (" Ora:" & (Date.Now.Hour & (":" & (Date.Now.Minute & (" - Error Number: " & (Err.Number & (" Line:" & (Erl() & (" in Form " & (Me.Name.ToString & (" - Descrizione Tecnica: " & (Err.Description & vbCrLf))))))))))))))))))
         Else
