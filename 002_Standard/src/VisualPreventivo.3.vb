@@ -42,7 +42,9 @@ Partial Public Class VisualPreventivo
         ' With a logo file the letterhead goes small (7 pt) under the logo at y 111 to 151.
         ' Without one it goes in 11 pt at y 20 to 120, taking the logo's space.
         If System.IO.File.Exists(LogoPath) = True Then
-            e.Graphics.DrawImage(Image.FromFile(LogoPath), 40, 10, 200, 100)
+            Dim logo As Image = Image.FromFile(LogoPath)
+            e.Graphics.DrawImage(logo, 40, 10, 200, 100)
+            logo.Dispose()
             myriga = objData.Item(1).ToString
             e.Graphics.DrawString(myriga, myfont7, Brushes.Black, 40, 111)
             myriga = objData.Item(2).ToString & "   N° " & objData.Item(3).ToString
@@ -575,5 +577,13 @@ L0:
             IO.File.AppendAllText(strFilename, Join(mymessage, ""))
         End If
         'No error
+        If objData IsNot Nothing AndAlso Not objData.IsClosed Then objData.Close()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
+        If myfont IsNot Nothing Then myfont.Dispose()
+        If myfont10 IsNot Nothing Then myfont10.Dispose()
+        If myfont11 IsNot Nothing Then myfont11.Dispose()
+        If myfont12 IsNot Nothing Then myfont12.Dispose()
+        If myfont16 IsNot Nothing Then myfont16.Dispose()
+        If myfont7 IsNot Nothing Then myfont7.Dispose()
     End Sub
 End Class
