@@ -16,8 +16,9 @@ Partial Public Class VisualPreventivo
         On Error GoTo PreviewAudioVisG_Error
         Dim tasso
         Dim Prezzosoltasso As Double
+        Dim NuovaRiga As Integer = -1
 
-        DataGridView1.Rows.Add(1)
+        NuovaRiga = DataGridView1.Rows.Add(1)
         ' inserisce riga nella tabella fattura
         If UBound(Split(TextBox12.Text, ",")) = 1 Then
             tasso = ""
@@ -94,6 +95,7 @@ PreviewAudioVisG_Exit:
 PreviewAudioVisG_Error:
 
         If Err.Number <> 0 Then
+            If NuovaRiga >= 0 Then DataGridView1.Rows.RemoveAt(NuovaRiga)
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             File.AppendAllText(Application.StartupPath & "\Error.log", DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " " & "Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - " & "Error Number: " & Err.Number & " Line:" & Erl() & " in Form " & Me.Name.ToString & " - " & "Descrizione Tecnica: " & Err.Description & vbNewLine)
             On Error GoTo 0
@@ -294,6 +296,8 @@ PreviewAudioVisG_Exit:
 PreviewAudioVisG_Error:
 
         If Err.Number <> 0 Then
+            If dataReader IsNot Nothing AndAlso Not dataReader.IsClosed Then dataReader.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             File.AppendAllText(Application.StartupPath & "\Error.log", DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " " & "Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - " & "Error Number: " & Err.Number & " Line:" & Erl() & " in Form " & Me.Name.ToString & " - " & "Descrizione Tecnica: " & Err.Description & vbNewLine)
             On Error GoTo 0
