@@ -288,10 +288,11 @@ Partial Public Class VisualPreventivo
         End If
 
         ' The line must be inserted first, because aggiornatotali reads the last row of
-        ' DataGridView1.
+        ' DataGridView1. A line that inserisciriga could not add leaves the totals.
+        Dim righe As Integer = DataGridView1.Rows.Count
         inserisciriga()
 
-        aggiornatotali()
+        If DataGridView1.Rows.Count > righe Then aggiornatotali()
 
     End Sub
 
