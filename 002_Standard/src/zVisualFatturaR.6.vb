@@ -7,8 +7,9 @@ Partial Public Class zVisualFatturaR
 
     ''' <summary>
     ''' Rewrites the invoice picked by number (ComboBox7) and year (ComboBox1): header, issuer,
-    ''' supplier and line items, then writes a line to Operazioni. Each statement runs on its own,
-    ''' so an error jumps to errore with the earlier statements already executed.
+    ''' supplier and line items, then writes a line to Operazioni. Header, issuer and supplier
+    ''' statements run on their own, so an error jumps to errore with those already executed; the
+    ''' line items are rewritten inside one transaction.
     ''' </summary>
     Private Sub emettifattura()
         On Error GoTo errore
@@ -151,8 +152,10 @@ Partial Public Class zVisualFatturaR
             objAdapter6 = objCommand6.ExecuteScalar
         End If
         '######  Inserimento Corpo Fattura  ######
+        Dim objTrans As MySqlTransaction = objConnection.BeginTransaction()
         mysql = "DELETE FROM ContenutoFatturaR WHERE Fattura=@Fattura"
         Dim objCommand8 As New MySqlCommand(mysql, objConnection)
+        objCommand8.Transaction = objTrans
         objCommand8.Parameters.AddWithValue("@Fattura", ID_FATTURA)
         Dim objReader8 As MySqlDataAdapter
         objReader8 = objCommand8.ExecuteScalar()
@@ -189,6 +192,7 @@ Partial Public Class zVisualFatturaR
             End If
             mysql = "INSERT INTO ContenutoFatturaR (Fattura,Descrizione,Un,Quantità,PrezzoUni,AliquotaIVA,Sconto) VALUES (@Fattura,@Descrizione,@Un,@Quantita,@PrezzoUni,@AliquotaIVA,@Sconto)"
             Dim objCommand9 As New MySqlCommand(mysql, objConnection)
+            objCommand9.Transaction = objTrans
             objCommand9.Parameters.AddWithValue("@Fattura", ID_FATTURA)
             objCommand9.Parameters.AddWithValue("@Descrizione", Descrizione)
             objCommand9.Parameters.AddWithValue("@Un", Un)
@@ -200,6 +204,7 @@ Partial Public Class zVisualFatturaR
             Dim objReader9 As MySqlDataAdapter
             objReader9 = objCommand9.ExecuteScalar()
         Next
+        objTrans.Commit()
         '###### Registra Operazione ######
         If objConnection.State = ConnectionState.Closed Then
             objConnection.Open()
@@ -225,6 +230,9 @@ Partial Public Class zVisualFatturaR
 ' This label is also reached on success. Err.Number is then 0, so nothing is shown or logged.
 errore:
         If Err.Number <> 0 Then
+            If objConnection.State <> ConnectionState.Closed Then
+                objConnection.Close()
+            End If
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & (Me.Name.ToString) & vbCr & vbLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             ' Errors are appended to Error.log in the application's startup folder, and the file
             ' is created if it is missing.
@@ -340,6 +348,9 @@ errore:
         End If
 errore:
         If Err.Number <> 0 Then
+            If objConnection.State <> ConnectionState.Closed Then
+                objConnection.Close()
+            End If
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & (Me.Name.ToString) & vbCr & vbLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim filename As String = System.Windows.Forms.Application.StartupPath & "\Error.log"
             System.IO.File.AppendAllText(filename, DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & (Me.Name.ToString) & " - Descrizione Tecnica: " & Err.Description & vbCr & vbLf)
