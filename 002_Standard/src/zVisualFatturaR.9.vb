@@ -251,11 +251,9 @@ Partial Public Class zVisualFatturaR
                 ' The VAT breakdown is drawn once, at the window's last row. On the last page that
                 ' is the grid's final row, so every row has been summed by then.
                 If I = ENDC - 1 Then
-                    ' The text is cut to one digit after the comma, and its length sets the
-                    ' alignment. For example, 12,5 gives "12,5", and "0" is appended so it prints
-                    ' as "12,50". With no comma, IndexOf is -1 and only the first character is
-                    ' kept.
-                    Icon = tAA.ToString.Substring(0, tAA.ToString.IndexOf(",") + 2)
+                    ' The full text sets the alignment. For example, 12,5 gets "0" appended so it
+                    ' prints as "12,50". With no comma, ",00" is appended.
+                    Icon = tAA.ToString
                     If UBound(Split(tAA, ",")) = 1 Then
                         If tAA.ToString.LastIndexOf(",") = tAA.ToString.Length - 2 Then
                             esValVariabileNew = 10
@@ -265,6 +263,7 @@ Partial Public Class zVisualFatturaR
                                 esValVariabileNew = 20
                                 argomento = "00"
                             Else
+                                esValVariabileNew = 15
                                 argomento = ""
                             End If
                         End If
@@ -280,7 +279,7 @@ Partial Public Class zVisualFatturaR
                     tESA = "0,00"
 
                     e.Graphics.DrawString(tESA & ",00", boldFont10, Brushes.Black, 300 - Int(tESA.ToString.Length * 5) + esValVariabileNew, 873)
-                    Isit = tAB.ToString.Substring(0, tAB.ToString.IndexOf(",") + 2)
+                    Isit = tAB.ToString
                     If UBound(Split(tAB, ",")) = 1 Then
                         If tAB.ToString.LastIndexOf(",") = tAB.ToString.Length - 2 Then
                             esValVariabileNew = 10
@@ -290,6 +289,7 @@ Partial Public Class zVisualFatturaR
                                 esValVariabileNew = 20
                                 argomento = "00"
                             Else
+                                esValVariabileNew = 15
                                 argomento = ""
                             End If
                         End If
@@ -305,7 +305,7 @@ Partial Public Class zVisualFatturaR
                     ' printed as "9,00".
                     tESB = (tAB - tBB) / 100 * (FIVA2)
                     tESB = Math.Round(tESB, 2, MidpointRounding.AwayFromZero)
-                    Sconto = tESB.ToString.Substring(0, tESB.ToString.IndexOf(",") + 2)
+                    Sconto = tESB.ToString
 
                     If UBound(Split(tESB, ",")) = 1 Then
                         If tESB.ToString.LastIndexOf(",") = tESB.ToString.Length - 2 Then
@@ -316,6 +316,7 @@ Partial Public Class zVisualFatturaR
                                 esValVariabileNew = 20
                                 argomento = "00"
                             Else
+                                esValVariabileNew = 15
                                 argomento = ""
                             End If
                         End If
@@ -326,7 +327,7 @@ Partial Public Class zVisualFatturaR
 
                     e.Graphics.DrawString(tESB & argomento, boldFont10, Brushes.Black, 300 - Int(Sconto.ToString.Length * 5) + esValVariabileNew, 895)
 
-                    Isit = tAC.ToString.Substring(0, tAC.ToString.IndexOf(",") + 2)
+                    Isit = tAC.ToString
                     If UBound(Split(tAC, ",")) = 1 Then
                         If tAC.ToString.LastIndexOf(",") = tAC.ToString.Length - 2 Then
                             esValVariabileNew = 10
@@ -336,6 +337,7 @@ Partial Public Class zVisualFatturaR
                                 esValVariabileNew = 20
                                 argomento = "00"
                             Else
+                                esValVariabileNew = 15
                                 argomento = ""
                             End If
                         End If
@@ -349,7 +351,7 @@ Partial Public Class zVisualFatturaR
 
                     tESC = (tAC - tBC) / 100 * (FIVA3)
                     tESC = Math.Round(tESC, 2, MidpointRounding.AwayFromZero)
-                    Sconto = tESC.ToString.Substring(0, tESC.ToString.IndexOf(",") + 2)
+                    Sconto = tESC.ToString
 
                     If UBound(Split(tESC, ",")) = 1 Then
                         If tESC.ToString.LastIndexOf(",") = tESC.ToString.Length - 2 Then
@@ -360,6 +362,7 @@ Partial Public Class zVisualFatturaR
                                 esValVariabileNew = 20
                                 argomento = "00"
                             Else
+                                esValVariabileNew = 15
                                 argomento = ""
                             End If
                         End If
@@ -370,7 +373,7 @@ Partial Public Class zVisualFatturaR
 
                     e.Graphics.DrawString(tESC & argomento, boldFont10, Brushes.Black, 300 - Int(Sconto.ToString.Length * 5) + esValVariabileNew, 917)
 
-                    Isit = tAD.ToString.Substring(0, tAD.ToString.IndexOf(",") + 2)
+                    Isit = tAD.ToString
                     If UBound(Split(Isit, ",")) = 1 Then
                         If tAD.ToString.LastIndexOf(",") = tAD.ToString.Length - 2 Then
                             esValVariabileNew = 10
@@ -380,6 +383,7 @@ Partial Public Class zVisualFatturaR
                                 esValVariabileNew = 20
                                 argomento = "00"
                             Else
+                                esValVariabileNew = 15
                                 argomento = ""
                             End If
                         End If
@@ -395,7 +399,7 @@ Partial Public Class zVisualFatturaR
 
                     tESD = (tAD - tBD) / 100 * (FIVA4)
                     tESD = Math.Round(tESD, 2, MidpointRounding.AwayFromZero)
-                    Sconto = tESD.ToString.Substring(0, tESD.ToString.IndexOf(",") + 2)
+                    Sconto = tESD.ToString
 
                     If UBound(Split(tESD, ",")) = 1 Then
                         If tESD.ToString.LastIndexOf(",") = tESD.ToString.Length - 2 Then
@@ -406,6 +410,7 @@ Partial Public Class zVisualFatturaR
                                 esValVariabileNew = 20
                                 argomento = "00"
                             Else
+                                esValVariabileNew = 15
                                 argomento = ""
                             End If
                         End If
@@ -421,7 +426,7 @@ Partial Public Class zVisualFatturaR
 
             ' tBT covers only rows in the four rate groups.
             tBT = tBA + tBB + tBC + tBD
-            situa = tBT.ToString.Substring(0, tBT.ToString.IndexOf(",") + 2)
+            situa = tBT.ToString
             If UBound(Split(tBT, ",")) = 1 Then
                 If tBT.ToString.LastIndexOf(",") = tBT.ToString.Length - 2 Then
                     esValVariabileNew = 10
@@ -431,6 +436,7 @@ Partial Public Class zVisualFatturaR
                         esValVariabileNew = 20
                         argomento = "00"
                     Else
+                        esValVariabileNew = 15
                         argomento = ""
                     End If
                 End If
@@ -445,7 +451,7 @@ Partial Public Class zVisualFatturaR
             imp = tAA + tAB + tAC + tAD
 
 
-            situa1 = imp.ToString.Substring(0, imp.ToString.IndexOf(",") + 2)
+            situa1 = imp.ToString
             If UBound(Split(imp, ",")) = 1 Then
                 If imp.ToString.LastIndexOf(",") = imp.ToString.Length - 2 Then
                     esValVariabileNew = 10
@@ -455,6 +461,7 @@ Partial Public Class zVisualFatturaR
                         esValVariabileNew = 20
                         argomento = "00"
                     Else
+                        esValVariabileNew = 15
                         argomento = ""
                     End If
                 End If
@@ -471,7 +478,7 @@ Partial Public Class zVisualFatturaR
             redd = (imp - tBT) + If(TextBox15.Text = "", 0, CDbl(TextBox15.Text) * 1) + If(TextBox16.Text = "", 0, CDbl(TextBox16.Text) * 1) + If(TextBox17.Text = "", 0, CDbl(TextBox17.Text) * 1)
 
             Dim docum As Double
-            situa2 = redd.ToString.Substring(0, redd.ToString.IndexOf(",") + 2)
+            situa2 = redd.ToString
             If UBound(Split(redd, ",")) = 1 Then
                 If redd.ToString.LastIndexOf(",") = redd.ToString.Length - 2 Then
                     esValVariabileNew = 10
@@ -481,6 +488,7 @@ Partial Public Class zVisualFatturaR
                         esValVariabileNew = 20
                         argomento = "00"
                     Else
+                        esValVariabileNew = 15
                         argomento = ""
                     End If
                 End If
@@ -494,7 +502,7 @@ Partial Public Class zVisualFatturaR
             docum = tESA + tESB + tESC + tESD
 
 
-            situazione2 = docum.ToString.Substring(0, docum.ToString.IndexOf(",") + 2)
+            situazione2 = docum.ToString
             If UBound(Split(docum, ",")) = 1 Then
                 If docum.ToString.LastIndexOf(",") = docum.ToString.Length - 2 Then
                     esValVariabileNew = 10
@@ -504,6 +512,7 @@ Partial Public Class zVisualFatturaR
                         esValVariabileNew = 20
                         argomento = "00"
                     Else
+                        esValVariabileNew = 15
                         argomento = ""
                     End If
                 End If
@@ -622,5 +631,16 @@ Errore:
             File.AppendAllText(Application.StartupPath & "\Error.log", "" & Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & (Err.Number) & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
         Else
         End If
+        If DtRP IsNot Nothing AndAlso Not DtRP.IsClosed Then DtRP.Close()
+        If DtR IsNot Nothing AndAlso Not DtR.IsClosed Then DtR.Close()
+        If objConnection.State = ConnectionState.Open Then
+            objConnection.Close()
+        End If
+        If boldFont8 IsNot Nothing Then boldFont8.Dispose()
+        If boldFont10 IsNot Nothing Then boldFont10.Dispose()
+        If boldFont11 IsNot Nothing Then boldFont11.Dispose()
+        If boldFont9 IsNot Nothing Then boldFont9.Dispose()
+        If boldFont16 IsNot Nothing Then boldFont16.Dispose()
+        If boldFont7 IsNot Nothing Then boldFont7.Dispose()
     End Sub
 End Class
