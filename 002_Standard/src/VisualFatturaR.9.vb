@@ -216,10 +216,9 @@ Partial Public Class VisualFatturaR
                 ' The rate summaries are drawn once, when the loop reaches the last row of this
                 ' final page. By then every row up to it has been added to its rate bucket.
                 If U = ENDC - 1 Then
-                    ' StampaChar keeps the text up to one digit after the comma, so 1234,56 gives
-                    ' "1234,5", and its length sets the left shift of the amount. With no comma,
-                    ' IndexOf is -1 and only the first character is kept.
-                    StampaChar = Netto1.ToString.Substring(0, Netto1.ToString.IndexOf(",") + 2)
+                    ' The length of the whole text in StampaChar sets the left shift of the
+                    ' amount.
+                    StampaChar = Netto1.ToString
                     If UBound(Split((Netto1), ",", -1, (CompareMethod.Binary))) = 1 Then
                         If Netto1.ToString.LastIndexOf(",") = Netto1.ToString.Length - 2 Then
                             posizioneVerticale = 10
@@ -229,6 +228,7 @@ Partial Public Class VisualFatturaR
                                 posizioneVerticale = 20
                                 stringa = "00"
                             Else
+                                posizioneVerticale = 15
                                 stringa = ""
                             End If
                         End If
@@ -249,7 +249,7 @@ Partial Public Class VisualFatturaR
 
 
                     'IVA 2*************IMBALLO
-                    StampaChar = Netto2.ToString.Substring(0, Netto2.ToString.IndexOf(",") + 2)
+                    StampaChar = Netto2.ToString
                     If UBound(Split((Netto2), ",", -1, (CompareMethod.Binary))) = 1 Then
                         If Netto2.ToString.LastIndexOf(",") = Netto2.ToString.Length - 2 Then
                             posizioneVerticale = 10
@@ -259,6 +259,7 @@ Partial Public Class VisualFatturaR
                                 posizioneVerticale = 20
                                 stringa = "00"
                             Else
+                                posizioneVerticale = 15
                                 stringa = ""
                             End If
                         End If
@@ -277,7 +278,7 @@ Partial Public Class VisualFatturaR
                     ' 0 at 22% gives 22.
                     oKFIVA2 = ((Netto2 - TotIVA2) / 100) * FIVA2
                     oKFIVA2 = Math.Round(oKFIVA2, 2, MidpointRounding.AwayFromZero)
-                    StampaChar = oKFIVA2.ToString.Substring(0, oKFIVA2.ToString.IndexOf(",") + 2)
+                    StampaChar = oKFIVA2.ToString
                     If UBound(Split((oKFIVA2), ",", -1, (CompareMethod.Binary))) = 1 Then
                         If oKFIVA2.ToString.LastIndexOf(",") = oKFIVA2.ToString.Length - 2 Then
                             posizioneVerticale = 10
@@ -287,6 +288,7 @@ Partial Public Class VisualFatturaR
                                 posizioneVerticale = 20
                                 stringa = "00"
                             Else
+                                posizioneVerticale = 15
                                 stringa = ""
                             End If
                         End If
@@ -297,7 +299,7 @@ Partial Public Class VisualFatturaR
                     e.Graphics.DrawString(oKFIVA2 & stringa, Fonte10, System.Drawing.Brushes.Black, 300 - (Int(StampaChar.ToString.Length) * 5) + posizioneVerticale, 895)
 
                     '****IVA 3
-                    StampaChar = Netto3.ToString.Substring(0, Netto3.ToString.IndexOf(",") + 2)
+                    StampaChar = Netto3.ToString
                     If UBound(Split((Netto3), ",", -1, (CompareMethod.Binary))) = 1 Then
                         If Netto3.ToString.LastIndexOf(",") = Netto3.ToString.Length - 2 Then
                             posizioneVerticale = 10
@@ -307,6 +309,7 @@ Partial Public Class VisualFatturaR
                                 posizioneVerticale = 20
                                 stringa = "00"
                             Else
+                                posizioneVerticale = 15
                                 stringa = ""
                             End If
                         End If
@@ -319,7 +322,7 @@ Partial Public Class VisualFatturaR
 
                     oKFIVA3 = ((Netto3 - TotIVA3) / 100) * FIVA3
                     oKFIVA3 = Math.Round(oKFIVA3, 2, MidpointRounding.AwayFromZero)
-                    StampaChar = oKFIVA3.ToString.Substring(0, oKFIVA3.ToString.IndexOf(",") + 2)
+                    StampaChar = oKFIVA3.ToString
                     If UBound(Split((oKFIVA3), ",", -1, (CompareMethod.Binary))) = 1 Then
                         If oKFIVA3.ToString.LastIndexOf(",") = oKFIVA3.ToString.Length - 2 Then
                             posizioneVerticale = 10
@@ -329,6 +332,7 @@ Partial Public Class VisualFatturaR
                                 posizioneVerticale = 20
                                 stringa = "00"
                             Else
+                                posizioneVerticale = 15
                                 stringa = ""
                             End If
                         End If
@@ -340,7 +344,7 @@ Partial Public Class VisualFatturaR
                     '************************'
 
                     '***********IVA4**********
-                    StampaChar = Netto4.ToString.Substring(0, Netto4.ToString.IndexOf(",") + 2)
+                    StampaChar = Netto4.ToString
                     If UBound(Split((StampaChar), ",", -1, (CompareMethod.Binary))) = 1 Then
                         If Netto4.ToString.LastIndexOf(",") = Netto4.ToString.Length - 2 Then
                             posizioneVerticale = 10
@@ -350,6 +354,7 @@ Partial Public Class VisualFatturaR
                                 posizioneVerticale = 20
                                 stringa = "00"
                             Else
+                                posizioneVerticale = 15
                                 stringa = ""
                             End If
                         End If
@@ -364,7 +369,7 @@ Partial Public Class VisualFatturaR
 
                     oKFIVA4 = ((Netto4 - TotIVA4) / 100) * FIVA4
                     oKFIVA4 = Math.Round(oKFIVA4, 2, MidpointRounding.AwayFromZero)
-                    StampaChar = oKFIVA4.ToString.Substring(0, oKFIVA4.ToString.IndexOf(",") + 2)
+                    StampaChar = oKFIVA4.ToString
                     If UBound(Split((oKFIVA4), ",", -1, (CompareMethod.Binary))) = 1 Then
                         If oKFIVA4.ToString.LastIndexOf(",") = oKFIVA4.ToString.Length - 2 Then
                             posizioneVerticale = 10
@@ -374,6 +379,7 @@ Partial Public Class VisualFatturaR
                                 posizioneVerticale = 20
                                 stringa = "00"
                             Else
+                                posizioneVerticale = 15
                                 stringa = ""
                             End If
                         End If
@@ -389,7 +395,7 @@ Partial Public Class VisualFatturaR
             ' TotNetto is rebuilt here from the cell-7 totals of the four rate buckets, so rows at
             ' any other rate are left out of it.
             TotNetto = TotIVA1 + TotIVA2 + TotIVA3 + TotIVA4
-            StampaChar = TotNetto.ToString.Substring(0, TotNetto.ToString.IndexOf(",") + 2)
+            StampaChar = TotNetto.ToString
             If UBound(Split((TotNetto), ",", -1, (CompareMethod.Binary))) = 1 Then
                 If TotNetto.ToString.LastIndexOf(",") = TotNetto.ToString.Length - 2 Then
                     posizioneVerticale = 10
@@ -399,6 +405,7 @@ Partial Public Class VisualFatturaR
                         posizioneVerticale = 20
                         stringa = "00"
                     Else
+                        posizioneVerticale = 15
                         stringa = ""
                     End If
                 End If
@@ -410,7 +417,7 @@ Partial Public Class VisualFatturaR
             ' This is the sum of the net amounts of the four rate buckets. It is held in an
             ' Object, so the string work below is late bound.
             TotaleImballo = Netto1 + Netto2 + Netto3 + Netto4
-            TotaleImballoSTR = TotaleImballo.ToString.Substring(0, TotaleImballo.ToString.IndexOf(",") + 2)
+            TotaleImballoSTR = TotaleImballo.ToString
             If UBound(Split((TotaleImballo), ",", -1, (CompareMethod.Binary))) = 1 Then
                 If TotaleImballo.ToString.LastIndexOf(",") = TotaleImballo.ToString.Length - 2 Then
                     posizioneVerticale = 10
@@ -420,6 +427,7 @@ Partial Public Class VisualFatturaR
                         posizioneVerticale = 20
                         stringa = "00"
                     Else
+                        posizioneVerticale = 15
                         stringa = ""
                     End If
                 End If
@@ -435,7 +443,7 @@ Partial Public Class VisualFatturaR
             ' Goods of 1000, a cell-7 total of 100 and charges of 10, 20 and 0 give 930.
             TotaleFatture = TotaleImballo - TotNetto + If(TextBox15.Text = "", 0, TextBox15.Text * 1) + If(TextBox16.Text = "", 0, TextBox16.Text * 1) + If(TextBox17.Text = "", 0, TextBox17.Text * 1)
 
-            TotaleFattureSTR = TotaleFatture.ToString.Substring(0, TotaleFatture.ToString.IndexOf(",") + 2)
+            TotaleFattureSTR = TotaleFatture.ToString
             If UBound(Split((TotaleFatture), ",", -1, (CompareMethod.Binary))) = 1 Then
                 If TotaleFatture.ToString.LastIndexOf(",") = TotaleFatture.ToString.Length - 2 Then
                     posizioneVerticale = 10
@@ -445,6 +453,7 @@ Partial Public Class VisualFatturaR
                         posizioneVerticale = 20
                         stringa = "00"
                     Else
+                        posizioneVerticale = 15
                         stringa = ""
                     End If
                 End If
@@ -456,7 +465,7 @@ Partial Public Class VisualFatturaR
             SCG = (oKFIVA1 + oKFIVA2 + oKFIVA3 + oKFIVA4)
 
 
-            StampaChar = SCG.ToString.Substring(0, SCG.ToString.IndexOf(",") + 2)
+            StampaChar = SCG.ToString
             If UBound(Split((SCG), ",", -1, (CompareMethod.Binary))) = 1 Then
                 If SCG.ToString.LastIndexOf(",") = SCG.ToString.Length - 2 Then
                     posizioneVerticale = 10
@@ -466,6 +475,7 @@ Partial Public Class VisualFatturaR
                         posizioneVerticale = 20
                         stringa = "00"
                     Else
+                        posizioneVerticale = 15
                         stringa = ""
                     End If
                 End If
@@ -582,6 +592,15 @@ ErrHandler:
             System.IO.File.AppendAllText(FILE_NAME, Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
         Else
         End If
+        If objConnection.State = ConnectionState.Open Then
+            objConnection.Close()
+        End If
+        If Fonte8 IsNot Nothing Then Fonte8.Dispose()
+        If Fonte10 IsNot Nothing Then Fonte10.Dispose()
+        If Fonte12 IsNot Nothing Then Fonte12.Dispose()
+        If Fonte11 IsNot Nothing Then Fonte11.Dispose()
+        If Fonte16 IsNot Nothing Then Fonte16.Dispose()
+        If Fonte7 IsNot Nothing Then Fonte7.Dispose()
     End Sub
 
 End Class
