@@ -296,6 +296,9 @@ errore:
         ' The normal path also falls through this label. Err.Number is nonzero only when an error
         ' jumped here, so the message and the log entry appear only then.
         If Err.Number <> 0 Then
+            If objConnection.State <> ConnectionState.Closed Then
+                objConnection.Close()
+            End If
             MsgBox("Unexpected error" + Err.Number.ToString + " in Form " + Me.Name.ToString + vbCrLf + "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim percorsoErr As String
             percorsoErr = Application.StartupPath + "\Error.log"
@@ -423,6 +426,9 @@ errore:
 
 errore:
         If Err.Number <> 0 Then
+            If objConnection.State <> ConnectionState.Closed Then
+                objConnection.Close()
+            End If
             MsgBox("Unexpected error" + Err.Number.ToString + " in Form " + Me.Name.ToString + vbCrLf + "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim percorsoErr As String
             percorsoErr = Application.StartupPath + "\Error.log"
