@@ -204,6 +204,7 @@ Partial Class VisualFatturaR
 ' is shown.
 Gestione:
         If Err.Number Then
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
 
             MsgBox("Unexpected error" & Err.Number.ToString + " in Form " & Me.Name.ToString + vbNewLine + "Contattare il Fornitore del Software per segnalare l'errore.")
 
@@ -380,6 +381,7 @@ Gestione:
         Exit Sub
 Gestione:
         If Err.Number Then
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
 
             MsgBox("Unexpected error" & Err.Number.ToString + " in Form " & Me.Name.ToString + vbNewLine + "Contattare il Fornitore del Software per segnalare l'errore.")
 
@@ -580,6 +582,7 @@ Gestione:
         Exit Sub
 Gestione:
         If Err.Number Then
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
 
             MsgBox("Unexpected error" & Err.Number.ToString + " in Form " & Me.Name.ToString + vbNewLine + "Contattare il Fornitore del Software per segnalare l'errore.")
 
