@@ -294,6 +294,7 @@ errore:
         If objConnection.State = ConnectionState.Open Then objConnection.Close()
 Errore:
         If Err.Number <> Nothing Then
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & _
                        "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim fileReader As String
@@ -483,6 +484,7 @@ Errore:
 
 Errore:
         If Err.Number <> Nothing Then
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & _
                        "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim fileReader As String
