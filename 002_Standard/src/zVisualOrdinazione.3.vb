@@ -34,22 +34,24 @@ Partial Public Class zVisualOrdinazione
         Dim baseFont4 As New Font("Arial", 16, FontStyle.Bold)
         Dim baseFont5 As New Font("Arial", 7, FontStyle.Bold)
         e.Graphics.DrawImage(ArcImg.PictureBox1.Image, 0, 0, 800, 1200)
-        ' From here on, any error jumps to Err_. That skips the rest of the page, the paging reset
-        ' and the connection close.
+        ' From here on, any error jumps to Err_. That skips the rest of the page and the paging
+        ' reset.
         On Error GoTo Err_
         Dim sSQL = "Select * FROM DatiOrdinazione"
         Dim com1 As MySqlCommand = New MySqlCommand(sSQL, objConnection)
         Dim myReader1 As MySqlDataReader = com1.ExecuteReader()
         ' Only the first row of DatiOrdinazione is used, and columns are read by position, so
-        ' their order matters. An empty table makes the read of column 10 fail and jump to Err_
-        ' with the reader still open.
+        ' their order matters. An empty table makes the read of column 10 fail and jump to Err_,
+        ' which closes the reader and the connection.
         myReader1.Read()
         Dim percorso As String = myReader1(10)
         ' Column 10 holds the logo path. If the file exists, the logo is drawn with the shop
         ' details in small type beneath it. Otherwise the details are printed in larger type in
         ' its place.
         If File.Exists(percorso) Then
-            e.Graphics.DrawImage(Image.FromFile(percorso), 40, 10, 200, 100)
+            Dim logo As Image = Image.FromFile(percorso)
+            e.Graphics.DrawImage(logo, 40, 10, 200, 100)
+            logo.Dispose()
             Dim stringa = myReader1(1).ToString
             e.Graphics.DrawString(stringa, baseFont5, Brushes.Black, 40, 111)
             stringa = myReader1(2).ToString + "   N° " + myReader1(3).ToString
@@ -91,14 +93,15 @@ Partial Public Class zVisualOrdinazione
 
         On Error Resume Next
         ' If the date does not parse, the error is ignored and preventivo keeps its default Date
-        ' value.
+        ' value. The entered text is then printed instead.
         Dim preventivo As Date = CType(GIORNO & "/" & ComboBox9.Text & "/" & ComboBox1.Text, Date)
+        Dim dataValida As Boolean = (Err.Number = 0)
         On Error GoTo Err_
         s = "Ordinazione"
         e.Graphics.DrawString(s, baseFont1, Brushes.Black, 40, 175)
         s = ComboBox7.Text
         e.Graphics.DrawString(s, baseFont1, Brushes.Black, 210, 175)
-        s = preventivo
+        s = If(dataValida, CStr(preventivo), GIORNO & "/" & ComboBox9.Text & "/" & ComboBox1.Text)
         e.Graphics.DrawString(s, baseFont1, Brushes.Black, 280, 175)
         s = CStr(NumPagParziale) + "/" + CStr(NumPagine)
         e.Graphics.DrawString(s, baseFont1, Brushes.Black, 375, 175)
@@ -506,11 +509,19 @@ Partial Public Class zVisualOrdinazione
 ' Normal flow also falls through here. Err.Number is 0 then, so nothing is shown or logged.
 Err_:
         If Err.Number <> 0 Then
+            If myReader1 IsNot Nothing AndAlso Not myReader1.IsClosed Then myReader1.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
 
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim Path As String = Application.StartupPath & "\Error.log"
             System.IO.File.AppendAllText(Path, Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & CStr(Date.Now.Hour) & ":" & CStr(Date.Now.Minute) & " - Error Number: " & CStr(Err.Number) & " Line:" & CStr(Err.Erl) & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description + vbCrLf)
         Else
         End If
+        baseFont.Dispose()
+        baseFont1.Dispose()
+        baseFont2.Dispose()
+        baseFont3.Dispose()
+        baseFont4.Dispose()
+        baseFont5.Dispose()
     End Sub
 End Class
