@@ -125,13 +125,13 @@ Partial Public Class zVisualOrdinazione
 
         '********************************************************************************************************************************
 
-        Query04 = "UPDATE Ordinazioni SET (Numero=@numero,Giorno=@giorno,Mese=@mese,Anno=@anno,Pagamento=@pagamento,ST=@st,SIN=@sin,SIM=@sim) WHERE ID=" & ID & ""
+        Query04 = "UPDATE Ordinazioni SET Numero=@numero,Giorno=@giorno,Mese=@mese,Anno=@anno,Pagamento=@pagamento,ST=@st,SIN=@sin,SIM=@sim WHERE ID=" & ID & ""
 
         commandoUPDATE = New MySqlCommand(Query04, objConnection)
         commandoUPDATE.Parameters.AddWithValue("@numero", ComboBox7.Text)
         commandoUPDATE.Parameters.AddWithValue("@giorno", Me.GIORNO)
         commandoUPDATE.Parameters.AddWithValue("@mese", ComboBox9.Text)
-        commandoUPDATE.Parameters.AddWithValue("@anno", ComboBox9.Text)
+        commandoUPDATE.Parameters.AddWithValue("@anno", ComboBox1.Text)
         commandoUPDATE.Parameters.AddWithValue("@pagamento", ComboBox4.Text)
         commandoUPDATE.Parameters.AddWithValue("@st", TextBox15.Text)
         commandoUPDATE.Parameters.AddWithValue("@sin", TextBox16.Text)
@@ -164,7 +164,7 @@ Partial Public Class zVisualOrdinazione
         ' before the next command runs.
         sdr.Close()
 
-        Query04 = "UPDATE IntestazioneOrdinazione SET (Nome=@nome,Via=@via,N=@n,CAP=@cap,Citta=@citta,Stato=@stato,Piva=@piva,CF=@cf,Reg=@reg,Logo=@logo) WHERE Fattura=" & ID & ""
+        Query04 = "UPDATE IntestazioneOrdinazione SET Nome=@nome,Via=@via,N=@n,CAP=@cap,Citta=@citta,Stato=@stato,Piva=@piva,CF=@cf,Reg=@reg,Logo=@logo WHERE Fattura=" & ID & ""
         scommand1 = New MySqlCommand(Query04, objConnection)
         scommand1.Parameters.AddWithValue("@nome", intest)
         scommand1.Parameters.AddWithValue("@via", indirizzo)
@@ -188,17 +188,19 @@ Partial Public Class zVisualOrdinazione
 
         '2- Se esiste, aggiorno
 
-        Query04 = "SELECT count(*) FROM Fornitori WHERE ID=" & Me.CLIENTE(ComboBox1.SelectedIndex) & ""
+        Query04 = "SELECT count(*) FROM Fornitori WHERE ID=" & Me.CLIENTE(ComboBox11.SelectedIndex) & ""
 
         scommand8 = New MySqlCommand(Query04, objConnection)
         sdr8 = scommand8.ExecuteReader()
         sdr8.Read()
+        Dim contaFornitori As Integer = sdr8(0)
+        sdr8.Close()
 
         ' A count of exactly 1 copies the stored supplier data. Any other count saves the fields
         ' shown on the form instead.
-        If sdr8(0) = 1 Then
+        If contaFornitori = 1 Then
 
-            Query04 = "SELECT * FROM Fornitori WHERE ID=" & Me.CLIENTE(ComboBox1.SelectedIndex) & ""
+            Query04 = "SELECT * FROM Fornitori WHERE ID=" & Me.CLIENTE(ComboBox11.SelectedIndex) & ""
 
             scommand = New MySqlCommand(Query04, objConnection)
             sdr = scommand.ExecuteReader()
@@ -231,7 +233,7 @@ Partial Public Class zVisualOrdinazione
             End If
 
 
-            Query04 = "UPDATE ClienteOrdinazione SET (Nome=@nome,Via=@via,N=@n,CAP=@cap,Città=@citta,Piva=@piva,CF=@cf,Stato=@stato,Prov=@prov,Intestazione=@intestazione)  WHERE Fattura=" & ID & ""
+            Query04 = "UPDATE ClienteOrdinazione SET Nome=@nome,Via=@via,N=@n,CAP=@cap,Città=@citta,Piva=@piva,CF=@cf,Stato=@stato,Prov=@prov,Intestazione=@intestazione  WHERE Fattura=" & ID & ""
             scommand3 = New MySqlCommand(Query04, objConnection)
             scommand3.Parameters.AddWithValue("@nome", intest)
             scommand3.Parameters.AddWithValue("@via", indirizzo)
@@ -262,7 +264,7 @@ Partial Public Class zVisualOrdinazione
                 Intest1 = "CN"
             End If
 
-            Query04 = "UPDATE ClienteOrdinazione SET (Nome=@nome,Via=@via,N=@n,CAP=@cap,Città=@citta,Piva=@piva,CF=@cf,Stato=@stato,Prov=@prov,Intestazione=@intestazione) WHERE Fattura=" & ID & ""
+            Query04 = "UPDATE ClienteOrdinazione SET Nome=@nome,Via=@via,N=@n,CAP=@cap,Città=@citta,Piva=@piva,CF=@cf,Stato=@stato,Prov=@prov,Intestazione=@intestazione WHERE Fattura=" & ID & ""
             scommand3 = New MySqlCommand(Query04, objConnection)
             scommand3.Parameters.AddWithValue("@nome", ComboBox1.Text)
             scommand3.Parameters.AddWithValue("@via", TextBox8.Text)
@@ -366,7 +368,7 @@ Partial Public Class zVisualOrdinazione
         ' The time parts are not zero-padded, so 09:05:03 is written as "9:5:3".
         Query04 = "INSERT INTO Operazioni (Data,Ora,Testo,Utente) VALUES ('" & Principale.DataMySql(Now.Date, "D") & "','" & Principale.DataMySql(Now.Date, "D") & " " & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "',@testo,@utente);"
         COMMANDO = New MySqlCommand(Query04, objConnection)
-        COMMANDO.Parameters.AddWithValue("@testo", "Eliminata l'ordinazione N°" & ComboBox7.Text & " del " & ComboBox1.Text)
+        COMMANDO.Parameters.AddWithValue("@testo", "Modificata l'ordinazione N°" & ComboBox7.Text & " del " & ComboBox1.Text)
         COMMANDO.Parameters.AddWithValue("@utente", Utente12)
         reader = COMMANDO.ExecuteScalar()
 
@@ -384,9 +386,12 @@ Partial Public Class zVisualOrdinazione
         End If
 
         Exit Sub
-' Reached from any failing statement in the method. The handler does not close the connection. Erl
-' reports 0 unless statements carry line numbers.
+' Reached from any failing statement in the method. The handler closes the connection, and with it
+' any open reader. Erl reports 0 unless statements carry line numbers.
 errorHandler:
+        If objConnection.State = ConnectionState.Open Then
+            objConnection.Close()
+        End If
         If Err.Number Then
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim errorMessagePath As String = Application.StartupPath + "\Error.log"
