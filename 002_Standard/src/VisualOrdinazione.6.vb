@@ -66,12 +66,12 @@ Partial Public Class VisualOrdinazione
 
         ' OLE DB binds ? parameters by position, not by name. The AddWithValue calls below must
         ' stay in the same order as the ? marks, with the ID last.
-        sqlupdateOrdine = "UPDATE Ordinazioni SET (Numero=?,Giorno=?,Mese=?,Anno=?,Pagamento=?,ST=?,SIN=?,SIM=?) WHERE ID=?"
+        sqlupdateOrdine = "UPDATE Ordinazioni SET Numero=?,Giorno=?,Mese=?,Anno=?,Pagamento=?,ST=?,SIN=?,SIM=? WHERE ID=?"
         comandoupdateOrdine = New OleDbCommand(sqlupdateOrdine, objConnection)
         comandoupdateOrdine.Parameters.AddWithValue("?", ComboBox7.Text)
         comandoupdateOrdine.Parameters.AddWithValue("?", GIORNO)
         comandoupdateOrdine.Parameters.AddWithValue("?", ComboBox9.Text)
-        comandoupdateOrdine.Parameters.AddWithValue("?", ComboBox9.Text)
+        comandoupdateOrdine.Parameters.AddWithValue("?", ComboBox1.Text)
         comandoupdateOrdine.Parameters.AddWithValue("?", ComboBox4.Text)
         comandoupdateOrdine.Parameters.AddWithValue("?", TextBox15.Text)
         comandoupdateOrdine.Parameters.AddWithValue("?", TextBox16.Text)
@@ -124,7 +124,7 @@ Partial Public Class VisualOrdinazione
         Dim comandoupdatetes As OleDbCommand
         Dim adpupdatetes As OleDbDataAdapter
 
-        sqlupdatetes = "UPDATE IntestazioneOrdinazione SET (Nome=?,Via=?,N=?,CAP=?,Citta=?,Stato=?,Piva=?,CF=?,Reg=?,Logo=?) WHERE Fattura=?"
+        sqlupdatetes = "UPDATE IntestazioneOrdinazione SET Nome=?,Via=?,N=?,CAP=?,Citta=?,Stato=?,Piva=?,CF=?,Reg=?,Logo=? WHERE Fattura=?"
         comandoupdatetes = New OleDbCommand(sqlupdatetes, objConnection)
         comandoupdatetes.Parameters.AddWithValue("?", rinome)
         comandoupdatetes.Parameters.AddWithValue("?", riviae)
@@ -150,7 +150,7 @@ Partial Public Class VisualOrdinazione
         Dim readesistcliente As OleDbDataReader
         ' This checks that the supplier row still exists. Only a count of exactly 1 takes the
         ' values from the database. Any other count falls back to the values shown on the form.
-        verificaesistcliente = "SELECT count(*) FROM Fornitori WHERE ID=" & CLIENTE(ComboBox1.SelectedIndex) & ""
+        verificaesistcliente = "SELECT count(*) FROM Fornitori WHERE ID=" & CLIENTE(ComboBox11.SelectedIndex) & ""
         comandoesistcliente = New OleDbCommand(verificaesistcliente, objConnection)
         readesistcliente = comandoesistcliente.ExecuteReader()
         readesistcliente.Read()
@@ -160,7 +160,7 @@ Partial Public Class VisualOrdinazione
             Dim sqlestrainfocliente As String
             Dim comandoestrainfocliente As OleDbCommand
             Dim readerestrainfocliente As OleDbDataReader
-            sqlestrainfocliente = "SELECT * FROM Fornitori WHERE ID=" & CLIENTE(ComboBox1.SelectedIndex) & ""
+            sqlestrainfocliente = "SELECT * FROM Fornitori WHERE ID=" & CLIENTE(ComboBox11.SelectedIndex) & ""
             comandoestrainfocliente = New OleDbCommand(sqlestrainfocliente, objConnection)
             readerestrainfocliente = comandoestrainfocliente.ExecuteReader()
             readerestrainfocliente.Read()
@@ -207,7 +207,7 @@ Partial Public Class VisualOrdinazione
             Dim comandoagclientebfat As OleDbCommand
             Dim adpagclientebfat As OleDbDataAdapter
 
-            sqlagclientebfat = "UPDATE ClienteOrdinazione SET (Nome=?,Via=?,N=?,CAP=?,Città=?,Piva=?,CF=?,Stato=?,Prov=?,Intestazione=?)  WHERE Fattura=?"
+            sqlagclientebfat = "UPDATE ClienteOrdinazione SET Nome=?,Via=?,N=?,CAP=?,Città=?,Piva=?,CF=?,Stato=?,Prov=?,Intestazione=?  WHERE Fattura=?"
             comandoagclientebfat = New OleDbCommand(sqlagclientebfat, objConnection)
             comandoagclientebfat.Parameters.AddWithValue("?", clnome)
             comandoagclientebfat.Parameters.AddWithValue("?", clin)
@@ -241,7 +241,7 @@ Partial Public Class VisualOrdinazione
             Dim comandoagclientebfat2 As OleDbCommand
             Dim adpagclientebfat2 As OleDbDataAdapter
 
-            sqlagclientebfat2 = "UPDATE ClienteOrdinazione SET (Nome=?,Via=?,N=?,CAP=?,Città=?,Piva=?,CF=?,Stato=?,Prov=?,Intestazione=?) WHERE Fattura=?"
+            sqlagclientebfat2 = "UPDATE ClienteOrdinazione SET Nome=?,Via=?,N=?,CAP=?,Città=?,Piva=?,CF=?,Stato=?,Prov=?,Intestazione=? WHERE Fattura=?"
             comandoagclientebfat2 = New OleDbCommand(sqlagclientebfat2, objConnection)
             ' This uses the same parameter order as the branch above, but the values come from the
             ' form's fields.
@@ -342,7 +342,7 @@ Partial Public Class VisualOrdinazione
         comandins.Parameters.AddWithValue("?", CStr(Now.Date))
         ' The hour and minute are not zero-padded, so 9:05 is stored as "9:5".
         comandins.Parameters.AddWithValue("?", CStr(Now.Hour) & ":" & CStr(Now.Minute))
-        comandins.Parameters.AddWithValue("?", "Eliminata l'ordinazione N°" & ComboBox7.Text & " del " & ComboBox1.Text)
+        comandins.Parameters.AddWithValue("?", "Modificata l'ordinazione N°" & ComboBox7.Text & " del " & ComboBox1.Text)
         ' The user name is read from the main form's TextBox6.
         comandins.Parameters.AddWithValue("?", operaz)
         adpdateins = comandins.ExecuteScalar()
@@ -356,8 +356,10 @@ Partial Public Class VisualOrdinazione
 
 ' Err_Form is also reached on normal completion, when Err.Number is 0. Error 91 is ignored
 ' silently. Any other error shows a message and appends a line to Error.log in the startup folder.
+' The connection is closed first, so the next call can open it again.
 Err_Form:
         'FORM DI ERRORE GENERICO
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
         If Err.Number = 0 Then
             'Nessun Errore
         ElseIf Err.Number = 91 Then
