@@ -107,7 +107,7 @@ errore:
         'carico i dati del fornitore
         If objConnection.State = ConnectionState.Closed Then objConnection.Open()
         ' A SelectedIndex of -1 or beyond the array bound raises an error and goes to errore5.
-        testo = "SELECT * FROM Fornitori WHERE ID=" & CLIENTE(ComboBox1.SelectedIndex) & ""
+        testo = "SELECT * FROM Fornitori WHERE ID=" & CLIENTE(ComboBox11.SelectedIndex) & ""
         cmd = New System.Data.OleDb.OleDbCommand(testo, objConnection)
         rs = cmd.ExecuteReader
         rs.Read()
