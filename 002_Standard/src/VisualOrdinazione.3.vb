@@ -48,7 +48,9 @@ Partial Public Class VisualOrdinazione
         ' When the logo file exists, the company lines sit under it in 7 pt from y 111. Otherwise
         ' they replace it in 11 pt bold from y 20, spaced 25 apart.
         If System.IO.File.Exists(PathImageD) = True Then
-            e.Graphics.DrawImage(Drawing.Image.FromFile(PathImageD), 40, 10, 200, 100)
+            Dim logo As Drawing.Image = Drawing.Image.FromFile(PathImageD)
+            e.Graphics.DrawImage(logo, 40, 10, 200, 100)
+            logo.Dispose()
 
             PRINTERS = rs.Item(1).ToString
             e.Graphics.DrawString(PRINTERS, FontD7, Brushes.Black, 40, 111)
@@ -103,9 +105,10 @@ Partial Public Class VisualOrdinazione
         On Error Resume Next
 
         ' Builds the date as day/month/year and parses it with the current culture. Under Resume
-        ' Next a failed conversion is skipped and leaves the default Date value, which is then
-        ' printed.
+        ' Next a failed conversion is skipped and leaves the default Date value; the entered text
+        ' is then printed instead.
         Dim sStringa As Date = GIORNO & "/" & ComboBox9.Text & "/" & ComboBox1.Text
+        Dim dataValida As Boolean = (Err.Number = 0)
 
         On Error GoTo LABEL22
         'Print Titolo
@@ -117,7 +120,7 @@ Partial Public Class VisualOrdinazione
         e.Graphics.DrawString(PRINTERS, FontD10, Brushes.Black, 210, 175)
 
         'Print Data
-        PRINTERS = sStringa
+        PRINTERS = If(dataValida, CStr(sStringa), GIORNO & "/" & ComboBox9.Text & "/" & ComboBox1.Text)
         e.Graphics.DrawString(PRINTERS, FontD10, Brushes.Black, 280, 175)
 
         'Print pagina X di Y
@@ -589,11 +592,18 @@ LABEL22:
         ' happens. After an error, HasMorePages keeps its default of False, so the print job ends
         ' with this page.
         If Err.Number <> 0 Then
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim MyPath As String = Application.StartupPath & "\Error.log"
             System.IO.File.AppendAllText(MyPath, DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
         Else
         End If
+        FontD8.Dispose()
+        FontD10.Dispose()
+        FontB11.Dispose()
+        FontD10L.Dispose()
+        FontB16.Dispose()
+        FontD7.Dispose()
 
     End Sub
 
