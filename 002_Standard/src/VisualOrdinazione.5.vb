@@ -11,8 +11,13 @@ Partial Public Class VisualOrdinazione
 
     'dichiarazione della funzione per inserire la riga di articolo
     Private Sub inserisciriga()
+        ' If a step fails, the row added below is removed and the exemption state is restored.
+        Dim riga As Integer = -1
+        Dim artivaPrec = ARTIVA
+        Dim abilitatoPrec As Boolean = ComboBox6.Enabled
         On Error GoTo ErrorHandler
         DataGridView1.Rows.Add(1)
+        riga = DataGridView1.Rows.Count - 1
         Dim dec4
         'per gestire l'IVA esente
         If UBound(Split(TextBox12.Text, ",")) = 1 Then
@@ -59,6 +64,11 @@ ErrorHandler:
             Dim PathErrLog As String = Application.StartupPath & "\Error.log"
             ' Each error appends one line to Error.log in the program folder.
             File.AppendAllText(PathErrLog, DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl() & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
+            If riga >= 0 Then
+                DataGridView1.Rows.RemoveAt(riga)
+                ARTIVA = artivaPrec
+                ComboBox6.Enabled = abilitatoPrec
+            End If
             Exit Sub
 
         End If
