@@ -262,10 +262,10 @@ errore:
     End Sub
     Private Sub ComboBox2_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox2.SelectedIndexChanged
         On Error Resume Next
-        ' This handler compares TextBox14 directly with TextBox12, not with TextBox12 times
-        ' TextBox10 as the text-box handlers do.
+        ' This handler compares TextBox14 with TextBox12 times TextBox10, as the text-box handlers
+        ' do.
         Dim Rprezzo As Double = TextBox14.Text
-        Dim Rtotale As Double = TextBox12.Text
+        Dim Rtotale As Double = TextBox12.Text * 1 * TextBox10.Text
 
         If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And Rprezzo <= Rtotale Then
             Button5.Enabled = True
@@ -276,7 +276,7 @@ errore:
     Private Sub ComboBox3_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox3.SelectedIndexChanged
         On Error Resume Next
         Dim prezzo As Double = TextBox14.Text
-        Dim totale As Double = TextBox12.Text
+        Dim totale As Double = TextBox12.Text * 1 * TextBox10.Text
 
         If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And prezzo <= totale Then
             Button5.Enabled = True
@@ -311,8 +311,10 @@ errore:
 
         ' The order matters here, because aggiornatotali reads the last row that inserisciriga has
         ' just added.
+        Dim righe As Integer = DataGridView1.Rows.Count
         inserisciriga()
-        aggiornatotali()
+        ' A line that fails is taken out again by inserisciriga, so it adds nothing to the totals.
+        If DataGridView1.Rows.Count > righe Then aggiornatotali()
 
     End Sub
 
