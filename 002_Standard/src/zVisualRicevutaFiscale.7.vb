@@ -90,12 +90,12 @@ Partial Public Class zVisualRicevutaFiscale
         If objConnection.State = ConnectionState.Closed Then objConnection.Open()
         ' Any failure in this block, including a receipt with no IvaRicFisc row, falls back to the
         ' rates in FIVA1 to FIVA4. DataGridView2 must already hold four rows when this runs.
+        Dim drpageid As MySqlDataReader = Nothing
         Try
 
             Dim sql As Object = "SELECT iva1,iva2,iva3,iva4 FROM IvaRicFisc WHERE IDfattura=" & IDF & ""
 
             Dim PaginaID As New MySqlCommand(sql, objConnection)
-            Dim drpageid As MySqlDataReader
             drpageid = PaginaID.ExecuteReader
 
             drpageid.Read()
@@ -108,6 +108,7 @@ Partial Public Class zVisualRicevutaFiscale
 
 
         Catch ex As Exception
+            If drpageid IsNot Nothing AndAlso Not drpageid.IsClosed Then drpageid.Close()
             DataGridView2.Rows(0).Cells(1).Value = FIVA1 & "%"
             DataGridView2.Rows(1).Cells(1).Value = FIVA2 & "%"
             DataGridView2.Rows(2).Cells(1).Value = FIVA3 & "%"
@@ -272,6 +273,7 @@ Partial Public Class zVisualRicevutaFiscale
         If objConnection.State = ConnectionState.Open Then objConnection.Close()
         Exit Sub
 10:     If Err.Number <> 0 Then
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error " & Err.Number.ToString & " in Form " & Me.Name.ToString & vbNewLine & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim AppPath = System.Windows.Forms.Application.StartupPath & "\Error.log"
             System.IO.File.AppendAllText(AppPath, Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbNewLine)
@@ -404,6 +406,7 @@ Partial Public Class zVisualRicevutaFiscale
         If objConnection.State = ConnectionState.Open Then objConnection.Close()
         Exit Sub
 10:     If Err.Number <> 0 Then
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error " & Err.Number.ToString & " in Form " & Me.Name.ToString & vbNewLine & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim AppPath = System.Windows.Forms.Application.StartupPath & "\Error.log"
             System.IO.File.AppendAllText(AppPath, Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbNewLine)
