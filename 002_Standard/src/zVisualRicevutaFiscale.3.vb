@@ -62,7 +62,9 @@ Partial Public Class zVisualRicevutaFiscale
         ' With a logo, the header goes below it in 7-point text, 10 units apart. Without one, it
         ' starts at the top in 11-point bold, 25 units apart.
         If (System.IO.File.Exists(percorso)) Then
-            e.Graphics.DrawImage(Image.FromFile(percorso), 40, 10, 200, 100)
+            Dim logo As Image = Image.FromFile(percorso)
+            e.Graphics.DrawImage(logo, 40, 10, 200, 100)
+            logo.Dispose()
 
             sValore = ReaderC(1).ToString
             e.Graphics.DrawString(sValore, f4, Brushes.Black, 40, 111)
@@ -291,7 +293,7 @@ Partial Public Class zVisualRicevutaFiscale
                     ValSplit = SommaImponibile10.ToString.Substring(0, CInt(SommaImponibile10.ToString.IndexOf(",")) + 2)
 
                     If UBound(Split(SommaImponibile10, ",")) = 1 Then
-                        If ValSplit.LastIndexOf(",") = ValSplit.Length - 2 Then
+                        If SommaImponibile10.ToString.LastIndexOf(",") = SommaImponibile10.ToString.Length - 2 Then
                             x = 10
                             y = "0"
                         ElseIf ValSplit.LastIndexOf(",") = ValSplit.Length - 1 Then
@@ -315,7 +317,7 @@ Partial Public Class zVisualRicevutaFiscale
 
                     ValSplit = SommaImponibile21.ToString.Substring(0, CInt(SommaImponibile21.ToString.IndexOf(",")) + 2)
                     If UBound(Split(SommaImponibile21, ",")) = 1 Then
-                        If ValSplit.LastIndexOf(",") = ValSplit.Length - 2 Then
+                        If SommaImponibile21.ToString.LastIndexOf(",") = SommaImponibile21.ToString.Length - 2 Then
                             x = 10
                             y = "0"
                         ElseIf ValSplit.LastIndexOf(",") = ValSplit.Length - 1 Then
@@ -337,7 +339,7 @@ Partial Public Class zVisualRicevutaFiscale
                     Parzdecimal2 = Math.Round(Parzdecimal2, 2, MidpointRounding.AwayFromZero)
                     ValSplit1 = Parzdecimal2.ToString.Substring(0, CInt(Parzdecimal2.ToString.IndexOf(",")) + 2)
                     If UBound(Split(Parzdecimal2, ",")) = 1 Then
-                        If ValSplit1.LastIndexOf(",") = ValSplit1.Length - 2 Then
+                        If Parzdecimal2.ToString.LastIndexOf(",") = Parzdecimal2.ToString.Length - 2 Then
                             x = 10
                             y = "0"
                         ElseIf ValSplit1.LastIndexOf(",") = ValSplit1.Length - 1 Then
@@ -356,7 +358,7 @@ Partial Public Class zVisualRicevutaFiscale
 
                     ValSplit = SommaImponibile41.ToString.Substring(0, CInt(SommaImponibile41.ToString.IndexOf(",")) + 2)
                     If UBound(Split(SommaImponibile41, ",")) = 1 Then
-                        If ValSplit.LastIndexOf(",") = ValSplit.Length - 2 Then
+                        If SommaImponibile41.ToString.LastIndexOf(",") = SommaImponibile41.ToString.Length - 2 Then
                             x = 10
                             y = "0"
                         ElseIf ValSplit.LastIndexOf(",") = ValSplit.Length - 1 Then
@@ -375,7 +377,7 @@ Partial Public Class zVisualRicevutaFiscale
                     Parzdecimal3 = Math.Round(Parzdecimal3, 2, MidpointRounding.AwayFromZero)
                     ValSplit1 = Parzdecimal3.ToString.Substring(0, CInt(Parzdecimal3.ToString.IndexOf(",")) + 2)
                     If UBound(Split(Parzdecimal3, ",")) = 1 Then
-                        If ValSplit1.LastIndexOf(",") = ValSplit1.Length - 2 Then
+                        If Parzdecimal3.ToString.LastIndexOf(",") = Parzdecimal3.ToString.Length - 2 Then
                             x = 10
                             y = "0"
                         ElseIf ValSplit1.LastIndexOf(",") = ValSplit1.Length - 1 Then
@@ -393,7 +395,7 @@ Partial Public Class zVisualRicevutaFiscale
 
                     ValSplit = SommaImponibile42.ToString.Substring(0, CInt(SommaImponibile42.ToString.IndexOf(",")) + 2)
                     If UBound(Split(ValSplit, ",")) = 1 Then
-                        If ValSplit.LastIndexOf(",") = ValSplit.Length - 2 Then
+                        If SommaImponibile42.ToString.LastIndexOf(",") = SommaImponibile42.ToString.Length - 2 Then
                             x = 10
                             y = "0"
                         ElseIf ValSplit.LastIndexOf(",") = ValSplit.Length - 1 Then
@@ -412,7 +414,7 @@ Partial Public Class zVisualRicevutaFiscale
                     Parzdecimal4 = Math.Round(Parzdecimal4, 2, MidpointRounding.AwayFromZero)
                     ValSplit1 = Parzdecimal4.ToString.Substring(0, CInt(Parzdecimal4.ToString.IndexOf(",")) + 2)
                     If UBound(Split(Parzdecimal4, ",")) = 1 Then
-                        If ValSplit1.LastIndexOf(",") = ValSplit1.Length - 2 Then
+                        If Parzdecimal4.ToString.LastIndexOf(",") = Parzdecimal4.ToString.Length - 2 Then
                             x = 10
                             y = "0"
                         ElseIf ValSplit1.LastIndexOf(",") = ValSplit1.Length - 1 Then
@@ -437,7 +439,7 @@ Partial Public Class zVisualRicevutaFiscale
 
             ValSplit = SommaImposta.ToString.Substring(0, CInt(SommaImposta.ToString.IndexOf(",")) + 2)
             If UBound(Split(SommaImposta, ",")) = 1 Then
-                If ValSplit.LastIndexOf(",") = ValSplit.Length - 2 Then
+                If SommaImposta.ToString.LastIndexOf(",") = SommaImposta.ToString.Length - 2 Then
                     x = 10
                     y = "0"
                 ElseIf ValSplit.LastIndexOf(",") = ValSplit.Length - 1 Then
@@ -456,7 +458,7 @@ Partial Public Class zVisualRicevutaFiscale
             ' stringa1 holds the sum of the four amounts per rate as a Double inside an Object.
             TotaleGenerale = stringa1.ToString.Substring(0, CInt(stringa1.ToString.IndexOf(",")) + 2)
             If UBound(Split(stringa1, ",")) = 1 Then
-                If TotaleGenerale.LastIndexOf(",") = TotaleGenerale.Length - 2 Then
+                If stringa1.ToString.LastIndexOf(",") = stringa1.ToString.Length - 2 Then
                     x = 10
                     y = "0"
                 ElseIf TotaleGenerale.LastIndexOf(",") = TotaleGenerale.Length - 1 Then
@@ -476,7 +478,7 @@ Partial Public Class zVisualRicevutaFiscale
             ' example, 122 - 22 + 0 + 0 + 5 gives 105.
             TotaleNetto = stringa1 - SommaImposta + If(TextBox15.Text = "", 0, TextBox15.Text * 1) + If(TextBox16.Text = "", 0, TextBox16.Text * 1) + If(TextBox17.Text = "", 0, TextBox17.Text * 1)
 
-            TotaleGenerale1 = TotaleNetto.ToString.Substring(0, CInt(TotaleGenerale1.ToString.IndexOf(",")) + 2)
+            TotaleGenerale1 = TotaleNetto.ToString
             If UBound(Split(TotaleNetto, ",")) = 1 Then
                 If TotaleGenerale1.LastIndexOf(",") = TotaleGenerale1.Length - 2 Then
                     x = 10
@@ -497,7 +499,7 @@ Partial Public Class zVisualRicevutaFiscale
             Parzdecimal = (Parzdecimal1 + Parzdecimal2 + Parzdecimal3 + Parzdecimal4)
             TotaleGenerale = Parzdecimal.ToString.Substring(0, CInt(Parzdecimal.ToString.IndexOf(",")) + 2)
             If UBound(Split(Parzdecimal, ",")) = 1 Then
-                If TotaleGenerale.LastIndexOf(",") = TotaleGenerale.Length - 2 Then
+                If Parzdecimal.ToString.LastIndexOf(",") = Parzdecimal.ToString.Length - 2 Then
                     x = 10
                     y = "0"
                 ElseIf TotaleGenerale.LastIndexOf(",") = TotaleGenerale.Length - 1 Then
@@ -591,6 +593,7 @@ Partial Public Class zVisualRicevutaFiscale
             ' gives Int(3.02) = 3, and 0 lines gives 0.
             NumPagine = Int(1 + ((NumeroRighe / RigheAssegnatePerPagina) - 0.01))
             RIGHEfatte = 0
+            RigaI = 0
         Else
             ' The PrintDocument calls this handler again for the next page. STARTC and ENDC keep
             ' their values, so that page continues where this one stopped.
@@ -612,6 +615,14 @@ L0:     '
             System.IO.File.AppendAllText(PercorsoErrore, DateTime.Now.Day.ToString + "/" + DateTime.Now.Month.ToString + "/" + DateTime.Now.Year.ToString + " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbNewLine)
         Else
         End If
+        If ReaderC IsNot Nothing AndAlso Not ReaderC.IsClosed Then ReaderC.Close()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
+        f.Dispose()
+        f1.Dispose()
+        f1Grassetto.Dispose()
+        f2.Dispose()
+        f3.Dispose()
+        f4.Dispose()
     End Sub
 
 End Class
