@@ -65,7 +65,9 @@ Partial Public Class zVisualRicevutaFiscale
         ' Without one, it is drawn in bold from the top, 25 units apart.
         If System.IO.File.Exists(LogoFat) Then
 
-            e.Graphics.DrawImage(Image.FromFile(LogoFat), 40, 10, 200, 100)
+            Dim LogoImg As Image = Image.FromFile(LogoFat)
+            e.Graphics.DrawImage(LogoImg, 40, 10, 200, 100)
+            LogoImg.Dispose()
             Dim tes As String = DATAREADER(1).ToString
             e.Graphics.DrawString(tes, FontStampataStretta, Brushes.Black, 40, 20 + 91)
             tes = DATAREADER(2).ToString + "   N° " + DATAREADER(3).ToString
@@ -602,7 +604,7 @@ Partial Public Class zVisualRicevutaFiscale
 
         End If
 
-        ' The connection opened at the start is closed here only when the page finishes normally.
+        ' The connection opened at the start is closed here when the page finishes normally.
         If objConnection.State = ConnectionState.Open Then
             objConnection.Close()
         End If
@@ -618,6 +620,13 @@ Errore:
             ' Each error is appended as one line to Error.log in the application folder. The file
             ' is created if it does not exist.
             System.IO.File.AppendAllText(Application.StartupPath & "\" & ERROR_LOG_FILE, Date.Now.Day.ToString + "/" + Date.Now.Month.ToString + "/" + Date.Now.Year.ToString + " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString + " - Descrizione Tecnica: " & Err.Description & vbNewLine)
+
+            If DATAREADER IsNot Nothing AndAlso Not DATAREADER.IsClosed Then
+                DATAREADER.Close()
+            End If
+            If objConnection.State = ConnectionState.Open Then
+                objConnection.Close()
+            End If
 
         End If
 
