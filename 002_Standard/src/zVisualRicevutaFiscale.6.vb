@@ -47,7 +47,7 @@ Partial Public Class zVisualRicevutaFiscale
         ' This ID keys every later UPDATE, DELETE and INSERT for this receipt.
         idfatt = drid.Item(0)
         drid.Close()
-        str5 = "UPDATE RicevuteFiscali SET (Numero=@numero,Giorno=" & GIORNO & ",Mese=@mese,Anno=@anno,Pagamento=@pagamento,ST=@st,SIN=@sin,SIM=@sim) WHERE ID=" & idfatt & ""
+        str5 = "UPDATE RicevuteFiscali SET Numero=@numero,Giorno=" & GIORNO & ",Mese=@mese,Anno=@anno,Pagamento=@pagamento,ST=@st,SIN=@sin,SIM=@sim WHERE ID=" & idfatt & ""
         cmdup = New MySqlCommand(str5, objConnection)
         cmdup.Parameters.AddWithValue("@numero", ComboBox7.Text)
         cmdup.Parameters.AddWithValue("@mese", ComboBox9.Text)
@@ -76,7 +76,7 @@ Partial Public Class zVisualRicevutaFiscale
         drt.Close()
         ' The shop details are copied from DatiFatture as they are now, so a reissued receipt
         ' carries the current shop data rather than the data from its first issue.
-        str5 = "UPDATE IntestazioneRicevutaFiscale SET (Nome=@nome,Via=@via,N=@n,CAP=@cap,Citta=@citta,Stato=@stato,Piva=@piva,CF=@cf,Reg=@reg,Logo=@logo) WHERE Fattura=" & idfatt & ""
+        str5 = "UPDATE IntestazioneRicevutaFiscale SET Nome=@nome,Via=@via,N=@n,CAP=@cap,Citta=@citta,Stato=@stato,Piva=@piva,CF=@cf,Reg=@reg,Logo=@logo WHERE Fattura=" & idfatt & ""
         cmdint = New MySqlCommand(str5, objConnection)
         cmdint.Parameters.AddWithValue("@nome", nomeristfatt)
         cmdint.Parameters.AddWithValue("@via", via)
@@ -93,7 +93,9 @@ Partial Public Class zVisualRicevutaFiscale
         cmdcount = New MySqlCommand(str5, objConnection)
         drcount = cmdcount.ExecuteReader
         drcount.Read()
-        If drcount.Item(0) = 1 Then
+        Dim conta As Integer = drcount.Item(0)
+        drcount.Close()
+        If conta = 1 Then
             ' Anagrafica is also read by position, with the province at column 31 and the country
             ' at column 11, so a change to that table's column order changes what is written here.
             str5 = "SELECT * FROM Anagrafica WHERE ID=" & CLIENTE(ComboBox8.SelectedIndex) & ""
@@ -117,7 +119,7 @@ Partial Public Class zVisualRicevutaFiscale
             Else
                 intestazione = "CN"
             End If
-            str5 = "UPDATE ClienteRicevutaFiscale SET (Nome=@nome,Via=@via,N=@n,CAP=@cap,Città=@citta,Piva=@piva,CF=@cf,Stato=@stato,Prov=@prov,Intestazione=@intestazione)  WHERE Fattura=" & idfatt & ""
+            str5 = "UPDATE ClienteRicevutaFiscale SET Nome=@nome,Via=@via,N=@n,CAP=@cap,Città=@citta,Piva=@piva,CF=@cf,Stato=@stato,Prov=@prov,Intestazione=@intestazione  WHERE Fattura=" & idfatt & ""
             cmdupcli = New MySqlCommand(str5, objConnection)
             cmdupcli.Parameters.AddWithValue("@nome", nomeristfatt)
             cmdupcli.Parameters.AddWithValue("@via", via)
@@ -140,7 +142,7 @@ Partial Public Class zVisualRicevutaFiscale
             Else
                 intestazione2 = "CN"
             End If
-            str5 = "UPDATE ClienteRicevutaFiscale SET (Nome=@nome,Via=@via,N=@n,CAP=@cap,Città=@citta,Piva=@piva,CF=@cf,Stato=@stato,Prov=@prov,Intestazione=@intestazione) WHERE Fattura=" & idfatt & ""
+            str5 = "UPDATE ClienteRicevutaFiscale SET Nome=@nome,Via=@via,N=@n,CAP=@cap,Città=@citta,Piva=@piva,CF=@cf,Stato=@stato,Prov=@prov,Intestazione=@intestazione WHERE Fattura=" & idfatt & ""
             cmdupcli2 = New MySqlCommand(str5, objConnection)
             cmdupcli2.Parameters.AddWithValue("@nome", ComboBox1.Text)
             cmdupcli2.Parameters.AddWithValue("@via", TextBox8.Text)
@@ -188,9 +190,8 @@ Partial Public Class zVisualRicevutaFiscale
             cmdins.Parameters.AddWithValue("@un", unita)
             cmdins.Parameters.AddWithValue("@quantita", quantita)
             cmdins.Parameters.AddWithValue("@prezzouni", prezzouni)
-            ' CStr formats with the current culture, so under an Italian culture 0.04 is sent as
-            ' "0,04".
-            cmdins.Parameters.AddWithValue("@aliquota", CStr(aliquota))
+            ' The rate is passed as a number, so it does not depend on the current culture.
+            cmdins.Parameters.AddWithValue("@aliquota", aliquota)
             cmdins.Parameters.AddWithValue("@sconto", sconto)
             dains = cmdins.ExecuteScalar
         Next
@@ -217,6 +218,7 @@ Partial Public Class zVisualRicevutaFiscale
         End If
         Exit Sub
 Err_emettii:
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
         MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
         ' Err.Erl is 0 unless the failing code has numbered lines. The timestamp is built as
         ' day/month/year with hour:minute, without padding.
