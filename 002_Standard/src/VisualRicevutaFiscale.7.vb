@@ -206,7 +206,7 @@ Partial Public Class VisualRicevutaFiscale
         Dim query44 As String
 
         'MODIFICO LA RICEVUTA FISCALE
-        query2 = "UPDATE RicevuteFiscali SET (Numero=?,Giorno=?,Mese=?,Anno=?,Pagamento=?,ST=?,SIN=?,SIM=?) WHERE ID=?"
+        query2 = "UPDATE RicevuteFiscali SET Numero=?,Giorno=?,Mese=?,Anno=?,Pagamento=?,ST=?,SIN=?,SIM=? WHERE ID=?"
         Comando6 = New OleDbCommand(query2, objConnection)
         Comando6.Parameters.AddWithValue("?", ComboBox7.Text)
         Comando6.Parameters.AddWithValue("?", GIORNO)
@@ -242,7 +242,7 @@ Partial Public Class VisualRicevutaFiscale
 
 
         'INSERISCO I DATI DELL'INTESTAZIONE
-        query2 = "UPDATE IntestazioneRicevutaFiscale SET (Nome=?,Via=?,N=?,CAP=?,Citta=?,Stato=?,Piva=?,CF=?,Reg=?,Logo=?) WHERE Fattura=?"
+        query2 = "UPDATE IntestazioneRicevutaFiscale SET Nome=?,Via=?,N=?,CAP=?,Citta=?,Stato=?,Piva=?,CF=?,Reg=?,Logo=? WHERE Fattura=?"
         Comando2 = New OleDbCommand(query2, objConnection)
         Comando2.Parameters.AddWithValue("?", Nome)
         Comando2.Parameters.AddWithValue("?", Indirizzo)
@@ -299,7 +299,7 @@ Partial Public Class VisualRicevutaFiscale
             End If
 
             'INSERISCO I DATI DEL CLIENTE
-            query2 = "UPDATE ClienteRicevutaFiscale SET (Nome=?,Via=?,N=?,CAP=?,Città=?,Piva=?,CF=?,Stato=?,Prov=?,Intestazione=?)  WHERE Fattura=?"
+            query2 = "UPDATE ClienteRicevutaFiscale SET Nome=?,Via=?,N=?,CAP=?,Città=?,Piva=?,CF=?,Stato=?,Prov=?,Intestazione=?  WHERE Fattura=?"
             Comando4 = New OleDbCommand(query2, objConnection)
             Comando4.Parameters.AddWithValue("?", Nome)
             Comando4.Parameters.AddWithValue("?", Indirizzo)
@@ -324,7 +324,7 @@ Partial Public Class VisualRicevutaFiscale
             Else
                 intestazione = "CN"
             End If
-            query2 = "UPDATE ClienteRicevutaFiscale SET (Nome=?,Via=?,N=?,CAP=?,Città=?,Piva=?,CF=?,Stato=?,Prov=?,Intestazione=?) WHERE Fattura=?"
+            query2 = "UPDATE ClienteRicevutaFiscale SET Nome=?,Via=?,N=?,CAP=?,Città=?,Piva=?,CF=?,Stato=?,Prov=?,Intestazione=? WHERE Fattura=?"
             Comando5 = New OleDbCommand(query2, objConnection)
             Comando5.Parameters.AddWithValue("?", ComboBox1.Text)
             Comando5.Parameters.AddWithValue("?", TextBox8.Text)
@@ -417,6 +417,7 @@ Partial Public Class VisualRicevutaFiscale
 ' 0 tells the two cases apart.
 L0:
         If Err.Number <> 0 Then
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             ' Erl is nonzero only for statements that carry numeric line labels.
             MsgBox("Unexpected error" & Err.Number.ToString + " in Form " & Me.Name.ToString + vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             'generazione del file di log errore
