@@ -254,7 +254,7 @@ erroredelete:
     Private Sub ComboBox2_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox2.SelectedIndexChanged
         On Error Resume Next
         Dim prezzo As Double = TextBox14.Text
-        Dim prezzoscontato As Double = TextBox12.Text
+        Dim prezzoscontato As Double = 1 * TextBox12.Text * TextBox10.Text
         If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And prezzo <= prezzoscontato Then
             Button5.Enabled = True
         Else
@@ -265,7 +265,7 @@ erroredelete:
     Private Sub ComboBox3_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox3.SelectedIndexChanged
         On Error Resume Next
         Dim prezzo As Double = TextBox14.Text
-        Dim prezzoscontato As Double = TextBox12.Text
+        Dim prezzoscontato As Double = 1 * TextBox12.Text * TextBox10.Text
         If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And prezzo <= prezzoscontato Then
             Button5.Enabled = True
         Else
@@ -295,9 +295,11 @@ erroredelete:
         Else
             Button6.Enabled = False
         End If
-        ' inserisciriga must come before aggiornatotali, which reads the row it has just added.
+        ' inserisciriga must come before aggiornatotali, which reads the row it has just added; a
+        ' line it could not add is not counted.
+        Dim righe As Integer = DataGridView1.Rows.Count
         inserisciriga()
-        aggiornatotali()
+        If DataGridView1.Rows.Count > righe Then aggiornatotali()
     End Sub
 
     ''' <summary>
