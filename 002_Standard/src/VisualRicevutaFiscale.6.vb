@@ -14,9 +14,10 @@ Partial Public Class VisualRicevutaFiscale
     ''' description, 4 unit price, 5 gross, 6 VAT %, 7 discount, 8 line total.
     ''' </summary>
     Private Sub inserisciriga()
-        ' Any error jumps to L0, so the row added below stays in the grid with only the cells
-        ' filled before the error.
+        ' Any error jumps to L0. The discount is converted before the row is added, so an empty or
+        ' non-numeric discount leaves no partly filled row in the grid.
         On Error GoTo L0
+        Dim sconto As Double = CDbl(TextBox14.Text)
         DataGridView1.Rows.Add(1)
 
         Dim y3
@@ -52,9 +53,7 @@ Partial Public Class VisualRicevutaFiscale
         Else
             y3 = ",00"
         End If
-        ' CDbl parses with the current culture, so an empty or non-numeric discount raises an
-        ' error and ends in L0.
-        DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value = (1 * CDbl(TextBox14.Text)) & y3
+        DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value = (1 * sconto) & y3
 
         ' Quantity times unit price. The cell strings are converted at run time, e.g. "2" *
         ' "12,50" = 25.
