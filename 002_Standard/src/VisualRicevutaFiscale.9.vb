@@ -134,14 +134,15 @@ errore:
                 Dim cercananame As New OleDbCommand(strsql, objConnection)
                 cercananame.Parameters.AddWithValue("?", riempi.Item(0))
                 Dim riempLINEEA As OleDbDataReader = cercananame.ExecuteReader
-                riempLINEEA.Read()
+                If riempLINEEA.Read() Then
                 ' A customer flagged "R" in field 12, or one with fields 2 and 3 both empty, is
                 ' shown by field 1. Otherwise fields 2 and 3 are joined with a space, so "A" and
-                ' "B" show as "A B".
-                If riempLINEEA.Item(12) = "R" Or (riempLINEEA.Item(2).ToString = "" And riempLINEEA.Item(3).ToString = "") Then
+                ' "B" show as "A B". A receipt without a customer row keeps the cell empty.
+                If riempLINEEA.Item(12).ToString = "R" Or (riempLINEEA.Item(2).ToString = "" And riempLINEEA.Item(3).ToString = "") Then
                     DataGridView4.Rows(i).Cells(4).Value = riempLINEEA.Item(1).ToString
                 Else
                     DataGridView4.Rows(i).Cells(4).Value = riempLINEEA.Item(2).ToString & " " & riempLINEEA.Item(3).ToString
+                End If
                 End If
                 riempLINEEA.Close()
             Next
