@@ -45,7 +45,9 @@ Partial Public Class VisualRicevutaFiscale
         ' from the top.
         Dim DatiImage As String = objReader(10)
         If System.IO.File.Exists(DatiImage) Then
-            e.Graphics.DrawImage(Image.FromFile(DatiImage), 40, 10, 200, 100)
+            Dim ImmagineLogo As Image = Image.FromFile(DatiImage)
+            e.Graphics.DrawImage(ImmagineLogo, 40, 10, 200, 100)
+            ImmagineLogo.Dispose()
             'stampo i dati aziendali
             riga = objReader(1).ToString
             e.Graphics.DrawString(riga, MyFontDatiIntestazione, Brushes.Black, 40, 111)
@@ -573,6 +575,7 @@ Partial Public Class VisualRicevutaFiscale
             ' 0.
             NumPagine = Int(1 + ((NumeroRighe / RigheAssegnatePerPagina) - 0.01))
             RIGHEfatte = 0
+            RigaI = 0
         Else
             ' Not the last page: another page is requested, and the next call draws the next
             ' slice.
