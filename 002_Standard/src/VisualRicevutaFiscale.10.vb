@@ -69,7 +69,9 @@ Partial Public Class VisualRicevutaFiscale
         Dim logo As String
         logo = REC(10)
         If File.Exists(logo) Then
-            e.Graphics.DrawImage(Image.FromFile(logo), 40, 10, 200, 100)
+            Dim ImmagineLogo As Image = Image.FromFile(logo)
+            e.Graphics.DrawImage(ImmagineLogo, 40, 10, 200, 100)
+            ImmagineLogo.Dispose()
             intestaz = REC(1).ToString
             e.Graphics.DrawString(intestaz, FS, Brushes.Black, 40, 111)
             intestaz = REC(2).ToString & "   N° " & REC(3).ToString
