@@ -20,7 +20,7 @@ Public Class ListaPreventivi46
     Private Shared Sub SenzaRighe(ByVal remota As Boolean)
         Documenti.Prova(remota, Sub(principale, messaggi)
                                     Documenti.Emesso(principale, messaggi, "Preventivo", remota)
-                                    Leggi(remota, "DELETE FROM ContenutoPreventivo")
+                                    EseguiSu(remota, "DELETE FROM ContenutoPreventivo")
                                     Dim lista As Form = Apri(principale, remota)
                                     Assert.AreEqual(0, messaggi.Count, String.Join(" / ", messaggi))
                                     Assert.AreEqual("Rossi", Casella(lista, "TextBox19").Text)
@@ -34,7 +34,7 @@ Public Class ListaPreventivi46
     Public Sub zListaPreventiviMostraUnPreventivoSenzaAliquoteProprie()
         Documenti.Prova(True, Sub(principale, messaggi)
                                   Documenti.Emesso(principale, messaggi, "Preventivo", True)
-                                  Leggi(True, "DELETE FROM IvaPreventivi")
+                                  EseguiSu(True, "DELETE FROM IvaPreventivi")
                                   Dim lista As Form = Apri(principale, True)
                                   Assert.AreEqual(0, messaggi.Count, String.Join(" / ", messaggi))
                                   Assert.AreEqual("Rossi", Casella(lista, "TextBox19").Text)
@@ -52,10 +52,6 @@ Public Class ListaPreventivi46
         griglia.CurrentCell = griglia.Rows(0).Cells(0)
         Solleva(griglia, "OnMouseClick", New MouseEventArgs(MouseButtons.Left, 1, 10, 10, 0))
         Return lista
-    End Function
-
-    Private Shared Function Leggi(ByVal remota As Boolean, ByVal sql As String) As String
-        Return If(remota, MySqlLeggi(sql), Sqlite("Database.mdb", sql))
     End Function
 
 End Class
