@@ -107,7 +107,8 @@ Partial Public Class VisualOrdinazione
         ' Builds the date as day/month/year and parses it with the current culture. Under Resume
         ' Next a failed conversion is skipped and leaves the default Date value; the entered text
         ' is then printed instead.
-        Dim sStringa As Date = GIORNO & "/" & ComboBox9.Text & "/" & ComboBox1.Text
+        Dim testoData As String = GIORNO & "/" & ComboBox9.Text & "/" & ComboBox1.Text
+        Dim sStringa As Date = testoData
         Dim dataValida As Boolean = (Err.Number = 0)
 
         On Error GoTo LABEL22
@@ -120,7 +121,7 @@ Partial Public Class VisualOrdinazione
         e.Graphics.DrawString(PRINTERS, FontD10, Brushes.Black, 210, 175)
 
         'Print Data
-        PRINTERS = If(dataValida, CStr(sStringa), GIORNO & "/" & ComboBox9.Text & "/" & ComboBox1.Text)
+        PRINTERS = If(dataValida, CStr(sStringa), testoData)
         e.Graphics.DrawString(PRINTERS, FontD10, Brushes.Black, 280, 175)
 
         'Print pagina X di Y

@@ -94,14 +94,15 @@ Partial Public Class zVisualOrdinazione
         On Error Resume Next
         ' If the date does not parse, the error is ignored and preventivo keeps its default Date
         ' value. The entered text is then printed instead.
-        Dim preventivo As Date = CType(GIORNO & "/" & ComboBox9.Text & "/" & ComboBox1.Text, Date)
+        Dim testoData As String = GIORNO & "/" & ComboBox9.Text & "/" & ComboBox1.Text
+        Dim preventivo As Date = CType(testoData, Date)
         Dim dataValida As Boolean = (Err.Number = 0)
         On Error GoTo Err_
         s = "Ordinazione"
         e.Graphics.DrawString(s, baseFont1, Brushes.Black, 40, 175)
         s = ComboBox7.Text
         e.Graphics.DrawString(s, baseFont1, Brushes.Black, 210, 175)
-        s = If(dataValida, CStr(preventivo), GIORNO & "/" & ComboBox9.Text & "/" & ComboBox1.Text)
+        s = If(dataValida, CStr(preventivo), testoData)
         e.Graphics.DrawString(s, baseFont1, Brushes.Black, 280, 175)
         s = CStr(NumPagParziale) + "/" + CStr(NumPagine)
         e.Graphics.DrawString(s, baseFont1, Brushes.Black, 375, 175)
