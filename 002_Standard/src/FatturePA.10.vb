@@ -5,14 +5,16 @@ Partial Public Class FatturePA
 
     ''' <summary>
     ''' Saves one electronic-invoice record for every row of DataGridView1, then copies the form's
-    ''' header fields and every child-grid row whose column 1 equals that row's key. No transaction
-    ''' wraps the inserts. Each one is written as it runs, so an exception partway through leaves
-    ''' the rows already inserted for this and earlier invoices.
+    ''' header fields and every child-grid row whose column 1 equals that row's key. All inserts
+    ''' run in one transaction, so an exception partway through rolls back every row inserted
+    ''' in this call.
     ''' </summary>
     Private Sub SalvaFtPA()
         If objConnection.State = ConnectionState.Closed Then
             objConnection.Open()
         End If
+        Dim tr As OleDbTransaction = Nothing
+        Try
 
         'PRENDO L'ID FATTURA
         Dim ID As Integer = 0
@@ -31,6 +33,7 @@ Partial Public Class FatturePA
         TextBox9.Text = ID
 
         rdrID.Close()
+        tr = objConnection.BeginTransaction()
 
         ' Each row in this grid becomes one saved invoice. A row whose cells hold Nothing makes
         ' the .Value.ToString calls below throw NullReferenceException.
@@ -47,7 +50,7 @@ Partial Public Class FatturePA
             strSQL = strSQL & "?,'NO','NO','NO','NO',?,?,?,?,'')"
 
             Dim cmdF As OleDbCommand
-            cmdF = New OleDbCommand(strSQL, objConnection)
+            cmdF = New OleDbCommand(strSQL, objConnection, tr)
             ' OLE DB parameters bind by position, not by name, so the AddWithValue calls must
             ' follow the order of the ? marks.
             cmdF.Parameters.AddWithValue("@FattID", IDM)
@@ -74,7 +77,7 @@ Partial Public Class FatturePA
             ' Every child row below is keyed on it, so it must be read before any of them are
             ' written.
             strSQL = "SELECT max(ID) FROM FattureElettroniche"
-            cmd1 = New OleDbCommand(strSQL, objConnection)
+            cmd1 = New OleDbCommand(strSQL, objConnection, tr)
             Dim rdrIDF1 As OleDbDataReader = cmd1.ExecuteReader
             rdrIDF1.Read()
             IDF = rdrIDF1.Item(0)
@@ -94,7 +97,7 @@ Partial Public Class FatturePA
             strSQL = strSQL & "'" & TextBox7.Text.Replace("'", "''") & "','" & TextBox8.Text.Replace("'", "''") & "')"
 
             Dim cmdM As OleDbCommand
-            cmdM = New OleDbCommand(strSQL, objConnection)
+            cmdM = New OleDbCommand(strSQL, objConnection, tr)
             Dim rdrIDM As OleDbDataAdapter = cmdM.ExecuteScalar
 
 
@@ -174,7 +177,7 @@ Partial Public Class FatturePA
 
 
             Dim cmdA As OleDbCommand
-            cmdA = New OleDbCommand(strSQL, objConnection)
+            cmdA = New OleDbCommand(strSQL, objConnection, tr)
             Dim rdrIDA As OleDbDataAdapter = cmdA.ExecuteScalar
 
             If objConnection.State = ConnectionState.Closed Then
@@ -206,7 +209,7 @@ Partial Public Class FatturePA
             strSQL = strSQL & "'" & TextBox48.Text.Replace("'", "''") & "','" & TextBox49.Text.Replace("'", "''") & "')"
 
             Dim cmdR As OleDbCommand
-            cmdR = New OleDbCommand(strSQL, objConnection)
+            cmdR = New OleDbCommand(strSQL, objConnection, tr)
             Dim rdrIDR As OleDbDataAdapter = cmdR.ExecuteScalar
 
             If objConnection.State = ConnectionState.Closed Then
@@ -234,7 +237,7 @@ Partial Public Class FatturePA
 
 
             Dim cmdD As OleDbCommand
-            cmdD = New OleDbCommand(strSQL, objConnection)
+            cmdD = New OleDbCommand(strSQL, objConnection, tr)
             Dim rdrIDD As OleDbDataAdapter = cmdD.ExecuteScalar
 
             If objConnection.State = ConnectionState.Closed Then
@@ -267,7 +270,7 @@ Partial Public Class FatturePA
 
 
             Dim cmdE As OleDbCommand
-            cmdE = New OleDbCommand(strSQL, objConnection)
+            cmdE = New OleDbCommand(strSQL, objConnection, tr)
             Dim rdrIDE As OleDbDataAdapter = cmdE.ExecuteScalar
 
             strSQL = "INSERT INTO FattureElettronicheCorpoSalvaDatiGeneraliDG (IDFattura,IDFatt,"
@@ -285,7 +288,7 @@ Partial Public Class FatturePA
             strSQL = strSQL & "'" & DataGridView1.Item(14, ib).Value.ToString.Replace("'", "''") & "','" & DataGridView1.Item(15, ib).Value.ToString.Replace("'", "''") & "')"
 
             Dim cmdDG As OleDbCommand
-            cmdDG = New OleDbCommand(strSQL, objConnection)
+            cmdDG = New OleDbCommand(strSQL, objConnection, tr)
             Dim rdrIDDG As OleDbDataAdapter = cmdDG.ExecuteScalar
 
             For k As Integer = 0 To DataGridView6.RowCount - 1
@@ -298,7 +301,7 @@ Partial Public Class FatturePA
                     strSQL = strSQL & "(" & IDF & "," & IDM & ",'" & DataGridView6.Item(2, k).Value.ToString.Replace("'", "''") & "',"
                     strSQL = strSQL & "'" & DataGridView6.Item(3, k).Value.ToString.Replace("'", "''") & "','" & DataGridView6.Item(4, k).Value.ToString.Replace("'", "''") & "')"
                     Dim cmdSM As OleDbCommand
-                    cmdSM = New OleDbCommand(strSQL, objConnection)
+                    cmdSM = New OleDbCommand(strSQL, objConnection, tr)
                     Dim rdrIDSM As OleDbDataAdapter = cmdSM.ExecuteScalar
                 End If
             Next k
@@ -313,7 +316,7 @@ Partial Public Class FatturePA
                     strSQL = strSQL & "'" & DataGridView5.Item(7, k).Value.ToString.Replace("'", "''") & "','" & DataGridView5.Item(8, k).Value.ToString.Replace("'", "''") & "','" & DataGridView5.Item(9, k).Value.ToString.Replace("'", "''") & "')"
 
                     Dim cmdCP As OleDbCommand
-                    cmdCP = New OleDbCommand(strSQL, objConnection)
+                    cmdCP = New OleDbCommand(strSQL, objConnection, tr)
                     Dim rdrIDCP As OleDbDataAdapter = cmdCP.ExecuteScalar
                 End If
             Next k
@@ -340,7 +343,7 @@ Partial Public Class FatturePA
                     strSQL = strSQL & "'" & DataGridView2.Item(18, k).Value.ToString.Replace("'", "''") & "','" & DataGridView2.Item(19, k).Value.ToString.Replace("'", "''") & "','" & DataGridView2.Item(20, k).Value.ToString.Replace("'", "''") & "',"
                     strSQL = strSQL & "'" & DataGridView2.Item(21, k).Value.ToString.Replace("'", "''") & "','" & DataGridView2.Item(22, k).Value.ToString.Replace("'", "''") & "','" & DataGridView2.Item(23, k).Value.ToString.Replace("'", "''") & "')"
                     Dim cmdDL As OleDbCommand
-                    cmdDL = New OleDbCommand(strSQL, objConnection)
+                    cmdDL = New OleDbCommand(strSQL, objConnection, tr)
                     Dim rdrIDDL As OleDbDataAdapter = cmdDL.ExecuteScalar
                 End If
             Next k
@@ -354,7 +357,7 @@ Partial Public Class FatturePA
                     strSQL = strSQL & "(" & IDF & "," & IDM & ",'" & DataGridView3.Item(2, k).Value.ToString.Replace("'", "''") & "',"
                     strSQL = strSQL & "'" & DataGridView3.Item(3, k).Value.ToString.Replace("'", "''") & "','" & DataGridView3.Item(4, k).Value.ToString.Replace("'", "''") & "')"
                     Dim cmdCA As OleDbCommand
-                    cmdCA = New OleDbCommand(strSQL, objConnection)
+                    cmdCA = New OleDbCommand(strSQL, objConnection, tr)
                     Dim rdrIDCA As OleDbDataAdapter = cmdCA.ExecuteScalar
                 End If
             Next k
@@ -368,7 +371,7 @@ Partial Public Class FatturePA
                     strSQL = strSQL & "(" & IDF & "," & IDM & ",'" & DataGridView16.Item(2, k).Value.ToString.Replace("'", "''") & "',"
                     strSQL = strSQL & "'" & DataGridView16.Item(3, k).Value.ToString.Replace("'", "''") & "','" & DataGridView16.Item(4, k).Value.ToString.Replace("'", "''") & "','" & DataGridView16.Item(5, k).Value.ToString.Replace("'", "''") & "')"
                     Dim cmdSM As OleDbCommand
-                    cmdSM = New OleDbCommand(strSQL, objConnection)
+                    cmdSM = New OleDbCommand(strSQL, objConnection, tr)
                     Dim rdrIDSM As OleDbDataAdapter = cmdSM.ExecuteScalar
                 End If
             Next k
@@ -383,7 +386,7 @@ Partial Public Class FatturePA
                     strSQL = strSQL & "'" & DataGridView18.Item(3, k).Value.ToString.Replace("'", "''") & "','" & DataGridView18.Item(4, k).Value.ToString.Replace("'", "''") & "',"
                     strSQL = strSQL & "'" & DataGridView18.Item(5, k).Value.ToString.Replace("'", "''") & "','" & DataGridView18.Item(6, k).Value.ToString.Replace("'", "''") & "')"
                     Dim cmdBSDG As OleDbCommand
-                    cmdBSDG = New OleDbCommand(strSQL, objConnection)
+                    cmdBSDG = New OleDbCommand(strSQL, objConnection, tr)
                     Dim rdrIDBSDG As OleDbDataAdapter = cmdBSDG.ExecuteScalar
                 End If
             Next k
@@ -398,7 +401,7 @@ Partial Public Class FatturePA
                     strSQL = strSQL & "'" & DataGridView7.Item(3, k).Value.ToString.Replace("'", "''") & "','" & DataGridView7.Item(4, k).Value.ToString.Replace("'", "''") & "',"
                     strSQL = strSQL & "'" & DataGridView7.Item(5, k).Value.ToString.Replace("'", "''") & "','" & DataGridView7.Item(6, k).Value.ToString.Replace("'", "''") & "','" & DataGridView7.Item(7, k).Value.ToString.Replace("'", "''") & "')"
                     Dim cmdOA As OleDbCommand
-                    cmdOA = New OleDbCommand(strSQL, objConnection)
+                    cmdOA = New OleDbCommand(strSQL, objConnection, tr)
                     Dim rdrIDOA As OleDbDataAdapter = cmdOA.ExecuteScalar
                 End If
             Next k
@@ -411,7 +414,7 @@ Partial Public Class FatturePA
                     strSQL = strSQL & "'" & DataGridView8.Item(3, k).Value.ToString.Replace("'", "''") & "','" & DataGridView8.Item(4, k).Value.ToString.Replace("'", "''") & "',"
                     strSQL = strSQL & "'" & DataGridView8.Item(5, k).Value.ToString.Replace("'", "''") & "','" & DataGridView8.Item(6, k).Value.ToString.Replace("'", "''") & "','" & DataGridView8.Item(7, k).Value.ToString.Replace("'", "''") & "')"
                     Dim cmdDCO As OleDbCommand
-                    cmdDCO = New OleDbCommand(strSQL, objConnection)
+                    cmdDCO = New OleDbCommand(strSQL, objConnection, tr)
                     Dim rdrIDDCO As OleDbDataAdapter = cmdDCO.ExecuteScalar
                 End If
             Next k
@@ -424,7 +427,7 @@ Partial Public Class FatturePA
                     strSQL = strSQL & "'" & DataGridView9.Item(3, k).Value.ToString.Replace("'", "''") & "','" & DataGridView9.Item(4, k).Value.ToString.Replace("'", "''") & "',"
                     strSQL = strSQL & "'" & DataGridView9.Item(5, k).Value.ToString.Replace("'", "''") & "','" & DataGridView9.Item(6, k).Value.ToString.Replace("'", "''") & "','" & DataGridView9.Item(7, k).Value.ToString.Replace("'", "''") & "')"
                     Dim cmdDCE As OleDbCommand
-                    cmdDCE = New OleDbCommand(strSQL, objConnection)
+                    cmdDCE = New OleDbCommand(strSQL, objConnection, tr)
                     Dim rdrDCE As OleDbDataAdapter = cmdDCE.ExecuteScalar
                 End If
             Next k
@@ -437,7 +440,7 @@ Partial Public Class FatturePA
                     strSQL = strSQL & "'" & DataGridView10.Item(3, k).Value.ToString.Replace("'", "''") & "','" & DataGridView10.Item(4, k).Value.ToString.Replace("'", "''") & "',"
                     strSQL = strSQL & "'" & DataGridView10.Item(5, k).Value.ToString.Replace("'", "''") & "','" & DataGridView10.Item(6, k).Value.ToString.Replace("'", "''") & "','" & DataGridView10.Item(7, k).Value.ToString.Replace("'", "''") & "')"
                     Dim cmdDR As OleDbCommand
-                    cmdDR = New OleDbCommand(strSQL, objConnection)
+                    cmdDR = New OleDbCommand(strSQL, objConnection, tr)
                     Dim rdrIDDR As OleDbDataAdapter = cmdDR.ExecuteScalar
                 End If
             Next k
@@ -450,7 +453,7 @@ Partial Public Class FatturePA
                     strSQL = strSQL & "'" & DataGridView11.Item(3, k).Value.ToString.Replace("'", "''") & "','" & DataGridView11.Item(4, k).Value.ToString.Replace("'", "''") & "',"
                     strSQL = strSQL & "'" & DataGridView11.Item(5, k).Value.ToString.Replace("'", "''") & "','" & DataGridView11.Item(6, k).Value.ToString.Replace("'", "''") & "','" & DataGridView11.Item(7, k).Value.ToString.Replace("'", "''") & "')"
                     Dim cmdDFC As OleDbCommand
-                    cmdDFC = New OleDbCommand(strSQL, objConnection)
+                    cmdDFC = New OleDbCommand(strSQL, objConnection, tr)
                     Dim rdrIDDFC As OleDbDataAdapter = cmdDFC.ExecuteScalar
                 End If
             Next k
@@ -462,7 +465,7 @@ Partial Public Class FatturePA
                     ' Only RiferimentoFase is stored, taken from column 2.
                     strSQL = strSQL & "(" & IDF & "," & IDM & ",'" & DataGridView12.Item(2, k).Value.ToString.Replace("'", "''") & "')"
                     Dim cmdDSAL As OleDbCommand
-                    cmdDSAL = New OleDbCommand(strSQL, objConnection)
+                    cmdDSAL = New OleDbCommand(strSQL, objConnection, tr)
                     Dim rdrIDDSAL As OleDbDataAdapter = cmdDSAL.ExecuteScalar
                 End If
             Next k
@@ -474,7 +477,7 @@ Partial Public Class FatturePA
                     ' Column 2 goes to Data and column 3 to TotPercorso.
                     strSQL = strSQL & "(" & IDF & "," & IDM & ",'" & DataGridView19.Item(2, k).Value.ToString.Replace("'", "''") & "','" & DataGridView19.Item(3, k).Value.ToString.Replace("'", "''") & "')"
                     Dim cmdDV As OleDbCommand
-                    cmdDV = New OleDbCommand(strSQL, objConnection)
+                    cmdDV = New OleDbCommand(strSQL, objConnection, tr)
                     Dim rdrIDDV As OleDbDataAdapter = cmdDV.ExecuteScalar
                 End If
             Next k
@@ -488,7 +491,7 @@ Partial Public Class FatturePA
                     strSQL = strSQL & "(" & IDF & "," & IDM & ",'" & DataGridView13.Item(2, k).Value.ToString.Replace("'", "''") & "',"
                     strSQL = strSQL & "'" & DataGridView13.Item(3, k).Value.ToString.Replace("'", "''") & "','" & DataGridView13.Item(4, k).Value.ToString.Replace("'", "''") & "','" & DataGridView13.Item(5, k).Value.ToString.Replace("'", "''") & "')"
                     Dim cmdDDDT As OleDbCommand
-                    cmdDDDT = New OleDbCommand(strSQL, objConnection)
+                    cmdDDDT = New OleDbCommand(strSQL, objConnection, tr)
                     Dim rdrIDDDT As OleDbDataAdapter = cmdDDDT.ExecuteScalar
                 End If
             Next k
@@ -519,7 +522,7 @@ Partial Public Class FatturePA
                     strSQL = strSQL & "'" & DataGridView14.Item(23, k).Value.ToString.Replace("'", "''") & "','" & DataGridView14.Item(24, k).Value.ToString.Replace("'", "''") & "','" & DataGridView14.Item(25, k).Value.ToString.Replace("'", "''") & "',"
                     strSQL = strSQL & "'" & DataGridView14.Item(26, k).Value.ToString.Replace("'", "''") & "','" & DataGridView14.Item(27, k).Value.ToString.Replace("'", "''") & "','" & DataGridView14.Item(28, k).Value.ToString.Replace("'", "''") & "')"
                     Dim cmdDDT As OleDbCommand
-                    cmdDDT = New OleDbCommand(strSQL, objConnection)
+                    cmdDDT = New OleDbCommand(strSQL, objConnection, tr)
                     Dim rdrIDDDT As OleDbDataAdapter = cmdDDT.ExecuteScalar
                 End If
             Next k
@@ -531,7 +534,7 @@ Partial Public Class FatturePA
                     ' Column 2 is Numero and column 3 is Data.
                     strSQL = strSQL & "(" & IDF & "," & IDM & ",'" & DataGridView15.Item(2, k).Value.ToString.Replace("'", "''") & "','" & DataGridView15.Item(3, k).Value.ToString.Replace("'", "''") & "')"
                     Dim cmdFP As OleDbCommand
-                    cmdFP = New OleDbCommand(strSQL, objConnection)
+                    cmdFP = New OleDbCommand(strSQL, objConnection, tr)
                     Dim rdrIDFP As OleDbDataAdapter = cmdFP.ExecuteScalar
                 End If
             Next k
@@ -560,7 +563,7 @@ Partial Public Class FatturePA
                     strSQL = strSQL & "'" & DataGridView21.Item(21, k).Value.ToString.Replace("'", "''") & "','" & DataGridView21.Item(22, k).Value.ToString.Replace("'", "''") & "','" & DataGridView21.Item(23, k).Value.ToString.Replace("'", "''") & "')"
 
                     Dim cmdDP As OleDbCommand
-                    cmdDP = New OleDbCommand(strSQL, objConnection)
+                    cmdDP = New OleDbCommand(strSQL, objConnection, tr)
                     Dim rdrIDDP As OleDbDataAdapter = cmdDP.ExecuteScalar
                 End If
             Next k
@@ -578,17 +581,23 @@ Partial Public Class FatturePA
                     strSQL = strSQL & "'" & DataGridView22.Item(3, k).Value.ToString.Replace("'", "''") & "','" & DataGridView22.Item(4, k).Value.ToString.Replace("'", "''") & "','" & DataGridView22.Item(5, k).Value.ToString.Replace("'", "''") & "',"
                     strSQL = strSQL & "'" & DataGridView22.Item(6, k).Value.ToString.Replace("'", "''") & "')"
                     Dim cmdAL As OleDbCommand
-                    cmdAL = New OleDbCommand(strSQL, objConnection)
+                    cmdAL = New OleDbCommand(strSQL, objConnection, tr)
                     Dim rdrA As OleDbDataAdapter = cmdAL.ExecuteScalar
                 End If
             Next k
         Next ib
+        tr.Commit()
+        Catch
+            If tr IsNot Nothing Then tr.Rollback()
+            Throw
+        Finally
 
-        ' The connection is closed only when the whole loop finishes. An exception raised earlier
-        ' leaves it in whatever state it had.
+        ' The connection is closed when the save ends, whether it completes or an exception is
+        ' raised.
         If objConnection.State = ConnectionState.Open Then
             objConnection.Close()
         End If
+        End Try
 
     End Sub
 
