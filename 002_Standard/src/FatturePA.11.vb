@@ -25,6 +25,7 @@ Partial Public Class FatturePA
             objConnection.Open()
         End If
 
+        Try
         Dim i As Integer
         Dim contatore As Integer
         For i = 0 To DataGridView1.RowCount - 1
@@ -289,10 +290,12 @@ Partial Public Class FatturePA
         Next
 
         ' The work is not done in a transaction. If one row throws, the invoices already inserted
-        ' stay in the database and the connection is left open.
+        ' stay in the database, and the connection is still closed.
+        Finally
         If objConnection.State = ConnectionState.Open Then
             objConnection.Close()
         End If
+        End Try
 
 
     End Sub
