@@ -98,6 +98,7 @@ Partial Public Class FatturePA
                strSql = "SELECT * FROM FattureElettroniche WHERE DOC=" & NumDocumento & ""
                cmd2 = New OleDbCommand(strSql, objConnection)
                rsDocumenti = cmd2.ExecuteReader
+               Try
                ' The loop calls Read exactly trovato times and never checks its result, so the
                ' count at 81 and this SELECT must return the same rows. rsDocumenti stays open
                ' through the whole loop while every section query below runs on objConnection.
@@ -129,13 +130,13 @@ Partial Public Class FatturePA
                        cmd2 = New OleDbCommand(strSql, objConnection)
                        rs2 = cmd2.ExecuteReader
                        rs2.Read()
-                       ComboBox1.Text = rs2.Item(2)
-                       TextBox3.Text = rs2.Item(3)
-                       TextBox4.Text = rs2.Item(4)
-                       TextBox5.Text = rs2.Item(5)
-                       TextBox6.Text = rs2.Item(6)
-                       TextBox7.Text = rs2.Item(7)
-                       TextBox8.Text = rs2.Item(8)
+                       ComboBox1.Text = rs2.Item(2).ToString
+                       TextBox3.Text = rs2.Item(3).ToString
+                       TextBox4.Text = rs2.Item(4).ToString
+                       TextBox5.Text = rs2.Item(5).ToString
+                       TextBox6.Text = rs2.Item(6).ToString
+                       TextBox7.Text = rs2.Item(7).ToString
+                       TextBox8.Text = rs2.Item(8).ToString
                        rs2.Close()
 
                        ' Each rs3.Item(n) below is the n-th name in this list, counted from 0: ID
@@ -945,13 +946,27 @@ Partial Public Class FatturePA
                    End If
 
                Next
-               ' This closes only after every invoice row for the DOC has been processed, because
-               ' the loop above reads from it on each pass.
+               Finally
+               ' Any section reader still open is closed first. On the normal path this closes only
+               ' after every invoice row for the DOC has been processed, because the loop above
+               ' reads from it on each pass.
+               ChiudiLettore(rs)
+               ChiudiLettore(rs2)
+               ChiudiLettore(rs3)
+               ChiudiLettore(rs4)
+               ChiudiLettore(rs5)
                rsDocumenti.Close()
+               End Try
            End If
 
 
 
+       End Sub
+
+       Private Sub ChiudiLettore(ByVal lettore As OleDbDataReader)
+           If lettore IsNot Nothing AndAlso Not lettore.IsClosed Then
+               lettore.Close()
+           End If
        End Sub
 
 End Class
