@@ -379,7 +379,7 @@ Partial Public Class FatturePA
         ' Fills the check tab with the ID, the full path of the stored signed file and the archive
         ' reference from the selected row.
         TextBox354.Text = DataGridView23.Item(0, DataGridView23.CurrentRow.Index).Value
-        TextBox355.Text = Principale.PercorsoDati & "\ArchivioFtPA\File\" & DataGridView23.Item(15, DataGridView23.CurrentRow.Index).Value
+        TextBox355.Text = If(DataGridView23.Item(15, DataGridView23.CurrentRow.Index).Value & "" = "", "", Principale.PercorsoDati & "\ArchivioFtPA\File\" & DataGridView23.Item(15, DataGridView23.CurrentRow.Index).Value)
         TextBox356.Text = DataGridView23.Item(16, DataGridView23.CurrentRow.Index).Value
         TabControl6.SelectedTab = TabPage30
     End Sub
@@ -401,6 +401,9 @@ Partial Public Class FatturePA
 
         'Pre setup:
         Dim controlli As Integer = 0
+        CheckBox57.Checked = False
+        CheckBox55.Checked = False
+        CheckBox56.Checked = False
 
         'Controllo Iniziale: Verificare nome file originale!
         If IO.Path.GetFileName(TextBox355.Text) = IO.Path.GetFileName(TextBox357.Text) Then
@@ -582,7 +585,7 @@ Partial Public Class FatturePA
             ' appended straight to SelectedPath.
             Dim nomefile As String = TextBox357.Text.Substring(TextBox357.Text.LastIndexOf("\"), TextBox357.TextLength - TextBox357.Text.LastIndexOf("\"))
 
-            FolderBrowserDialog1.ShowDialog()
+            If FolderBrowserDialog1.ShowDialog() <> Windows.Forms.DialogResult.OK Then Exit Sub
             If FolderBrowserDialog1.SelectedPath = "" Then
             Else
                 ' Copies without overwrite: if a file with that name exists, the error lands in
