@@ -114,7 +114,7 @@ Partial Public Class FatturePA
             For oleRigaCorrente = 0 To DataGridView25.RowCount - 1
                 oleTestoXcls = oleTestoXcls & (ubicazione & ubicazione & "<File>" & vbNewLine)
                 '   Inizio caricamento file del PdA
-                oleTestoXcls = oleTestoXcls & (ubicazione & ubicazione & ubicazione & "<ID>" & DataGridView25.Item(2, oleRigaCorrente).Value & "</ID>" & vbNewLine)
+                oleTestoXcls = oleTestoXcls & (ubicazione & ubicazione & ubicazione & "<ID>" & System.Security.SecurityElement.Escape(Convert.ToString(DataGridView25.Item(2, oleRigaCorrente).Value)) & "</ID>" & vbNewLine)
                 ' Impronta holds only the algorithm name. The hash values themselves are written
                 ' elsewhere, in the .hash files and FileGruppo.Impronta.
                 oleTestoXcls = oleTestoXcls & (ubicazione & ubicazione & ubicazione & "<Impronta>SHA-256</Impronta>" & vbNewLine)
@@ -252,7 +252,7 @@ Partial Public Class FatturePA
             Dim oleLeggeRecord As OleDbDataReader
             ' A PdA counts as closed once an iPdA row refers to it. Files can then no longer be
             ' removed.
-            SenzaDati2 = "SELECT Count(*) FROM iPdA WHERE IDPdA=?"
+            SenzaDati2 = "SELECT Count(*) FROM iPdA WHERE PdaID=?"
             oleLeggeDatabase = New OleDbCommand(SenzaDati2, objConnection)
             oleLeggeDatabase.Parameters.AddWithValue("?", DataGridView25.Item(1, DataGridView25.CurrentRow.Index).Value.ToString)
             oleLeggeRecord = oleLeggeDatabase.ExecuteReader
@@ -311,7 +311,7 @@ Partial Public Class FatturePA
         ' The hash is taken from the file path in TextBox357, not from the chosen folder.
         File.AppendAllText(Principale.PercorsoDati & "\ArchivioFtPA\File\" & OleNomeFile & ".hash", FileHASHSHA1(TextBox357.Text))
 
-        File.Copy(FolderBrowserDialog1.SelectedPath & OleNomeFile & ".hash", FolderBrowserDialog3.SelectedPath & "\" & "iPdA_" & TextBox371.Text & ".hash")
+        File.Copy(Principale.PercorsoDati & "\ArchivioFtPA\File\" & OleNomeFile & ".hash", FolderBrowserDialog1.SelectedPath & OleNomeFile & ".hash")
 
 
         If objConnection.State = ConnectionState.Closed Then
@@ -365,12 +365,13 @@ Partial Public Class FatturePA
     ''' characters.
     ''' </summary>
     Public Function FileHASHSHA1(ByVal NomeFILE As String) As String
-        Dim objFileStream As FileStream = File.OpenRead(NomeFILE)
-        Dim objSHA As System.Security.Cryptography.SHA256
-        Dim btSHAHash As Byte()
-        objSHA = System.Security.Cryptography.SHA256.Create()
-        btSHAHash = objSHA.ComputeHash(objFileStream)
-        Return Convert.ToBase64String(btSHAHash)
+        Using objFileStream As FileStream = File.OpenRead(NomeFILE)
+            Dim objSHA As System.Security.Cryptography.SHA256
+            Dim btSHAHash As Byte()
+            objSHA = System.Security.Cryptography.SHA256.Create()
+            btSHAHash = objSHA.ComputeHash(objFileStream)
+            Return Convert.ToBase64String(btSHAHash)
+        End Using
     End Function
 
     Private Sub Button100_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button100.Click
