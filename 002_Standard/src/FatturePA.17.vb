@@ -117,7 +117,7 @@ Partial Public Class FatturePA
         ' reading column 0 throws.
         strQuery = "SELECT NomeFileFirmato FROM iPdA WHERE ID=?"
         objCommand_1 = New OleDbCommand(strQuery, objConnection)
-        objCommand_1.Parameters.AddWithValue("?", TextBox369.Text)
+        objCommand_1.Parameters.AddWithValue("?", TextBox373.Text)
         objDataReader = objCommand_1.ExecuteReader()
         objDataReader.Read()
         nomefilefirmato = objDataReader(0).ToString()
@@ -129,7 +129,7 @@ Partial Public Class FatturePA
         End If
         strQuery = "UPDATE iPdA SET Firmato='NO',FileFirmato='',NomeFileFirmato='' WHERE ID=?"
         objCommand = New OleDbCommand(strQuery, objConnection)
-        objCommand.Parameters.AddWithValue("?", TextBox371.Text)
+        objCommand.Parameters.AddWithValue("?", TextBox373.Text)
         objDataAdapter = objCommand.ExecuteScalar()
 
         If objConnection.State = ConnectionState.Open Then
@@ -172,7 +172,7 @@ Partial Public Class FatturePA
         ' NomeFileMarcato. A row with this ID must exist.
         strQuery = "SELECT NomeFileMarcato FROM iPdA WHERE ID=?"
         objCommand_1 = New OleDbCommand(strQuery, objConnection)
-        objCommand_1.Parameters.AddWithValue("?", TextBox371.Text)
+        objCommand_1.Parameters.AddWithValue("?", TextBox373.Text)
         objDataReader = objCommand_1.ExecuteReader()
         objDataReader.Read()
         nomefilemarcato = objDataReader(0).ToString()
@@ -182,7 +182,7 @@ Partial Public Class FatturePA
         End If
         strQuery = "UPDATE iPdA SET MarcaturaTemporale2='',Marcato='NO',FileMarcato='',NomeFileMarcato='' WHERE ID=?"
         objCommand = New OleDbCommand(strQuery, objConnection)
-        objCommand.Parameters.AddWithValue("?", TextBox371.Text)
+        objCommand.Parameters.AddWithValue("?", TextBox373.Text)
         objDataAdapter = objCommand.ExecuteScalar()
 
         If objConnection.State = ConnectionState.Open Then
@@ -406,9 +406,10 @@ Partial Public Class FatturePA
         End If
 
         Dim objCommand As System.Data.OleDb.OleDbCommand
-        Dim objDataReader As System.Data.OleDb.OleDbDataReader
+        Dim objDataReader As System.Data.OleDb.OleDbDataReader = Nothing
         Dim strQuery As Object
 
+        Try
         strQuery = "SELECT FileXML FROM iPdA WHERE ID=?"
         objCommand = New OleDbCommand(strQuery, objConnection)
         objCommand.Parameters.AddWithValue("?", DataGridView26(0, DataGridView26.CurrentRow.Index).Value)
@@ -420,7 +421,14 @@ Partial Public Class FatturePA
         ' AppendAllText adds to an existing file, so the delete above is what keeps a second
         ' export from doubling the XML. When the file is absent, AppendAllText creates it.
         File.AppendAllText(Principale.PercorsoDati & "\ArchivioFtPA\iPdA\" & TextBox371.Text & "\iPdA_" & TextBox371.Text & ".xml", objDataReader(0))
-        objDataReader.Close()
+        Finally
+            If objDataReader IsNot Nothing Then
+                objDataReader.Close()
+            End If
+            If objConnection.State = ConnectionState.Open Then
+                objConnection.Close()
+            End If
+        End Try
     End Sub
 
     Private Sub Button108_Click_1(sender As System.Object, e As System.EventArgs) Handles Button108.Click
