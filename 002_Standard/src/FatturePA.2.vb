@@ -89,11 +89,18 @@ Partial Public Class FatturePA
                 End If
 
             Catch ex As Exception
+                If objConnectionFTPA.State = ConnectionState.Open Then
+                    objConnectionFTPA.Close()
+                End If
+                If File.Exists(Application.StartupPath & "\FTPADB.mdb") Then
+                    File.Delete(Application.StartupPath & "\FTPADB.mdb")
+                End If
                 MsgBox("Il File necessario per le FtPA non è installato ed, al momento, non è possibile scaricarlo dalla rete!" _
                        & vbCrLf & _
                        "Controllare la connesisone ad internet e riprovare." _
                        & vbCrLf & _
-                       "Se il problema persiste contattare il fornitore del software al numero: " & Principale.TextBox3.Text & " oppure " & Principale.TextBox2.Text, MsgBoxStyle.Critical)
+                       "Se il problema persiste contattare il fornitore del software al numero: " & Principale.TextBox3.Text & " oppure " & Principale.TextBox2.Text _
+                       & vbCrLf & ex.Message, MsgBoxStyle.Critical)
                 Me.Close()
             End Try
         End If
