@@ -238,6 +238,7 @@ Partial Public Class FatturePA
     ''' identical six items.
     ''' </summary>
     Private Sub riempicombonumerazione()
+        Dim sel66 As Integer = ComboBox66.SelectedIndex, sel69 As Integer = ComboBox69.SelectedIndex
         ComboBox66.Items.Clear()
         ComboBox66.Items.Add(" ")
         ComboBox66.Items.Add("A")
@@ -247,7 +248,7 @@ Partial Public Class FatturePA
         ComboBox66.Items.Add("PA")
         Try
             ' Any index outside 0..5 throws, and the catch falls back to the blank entry.
-            ComboBox66.SelectedIndex = ComboBox66.SelectionStart
+            ComboBox66.SelectedIndex = Math.Max(sel66, 0)
         Catch ex As Exception
             ComboBox66.SelectedIndex = 0
         End Try
@@ -259,7 +260,7 @@ Partial Public Class FatturePA
         ComboBox69.Items.Add("D")
         ComboBox69.Items.Add("PA")
         Try
-            ComboBox69.SelectedIndex = ComboBox69.SelectionStart
+            ComboBox69.SelectedIndex = Math.Max(sel69, 0)
         Catch ex As Exception
             ComboBox69.SelectedIndex = 0
         End Try
