@@ -51,6 +51,8 @@ Partial Public Class FatturePA
         Dim SCONTOind As Double
         Dim IMPORTOsca As Double
         Dim IvaRiep As Double
+        Dim AliqCassa As String = ""
+        Dim CassaRiep As Double
 
         Dim comando99 As System.Data.OleDb.OleDbCommand
         Dim reader99 As System.Data.OleDb.OleDbDataReader
@@ -324,7 +326,7 @@ Partial Public Class FatturePA
             For ii = 0 To DataGridView5.RowCount - 1
                 If DataGridView5.Item(1, ii).Value = numrighe Then
                     Testo = Testo & Dett & "Cassa Previdenziale" & Chr(13) & Chr(10)
-                    Testo = Testo & Dett & Dett & "Tipologia: " & DataGridView5.Item(2, ii).Value & TestoSoc & Chr(13) & Chr(10)
+                    Testo = Testo & Dett & Dett & "Tipologia: " & DataGridView5.Item(2, ii).Value & Chr(13) & Chr(10)
                     Testo = Testo & Dett & Dett & "Importo: " & DataGridView5.Item(3, ii).Value & Chr(13) & Chr(10)
                     Testo = Testo & Dett & Dett & "Aliquota: " & DataGridView5.Item(4, ii).Value & Chr(13) & Chr(10) 'aliquota
                     ' Grid values are compared as text. Only the exact string "0.00" is hidden;
@@ -357,7 +359,7 @@ Partial Public Class FatturePA
             For ii = 0 To DataGridView6.RowCount - 1 'SCONTO GLOBALE/MAGGIORAZIONE
                 If DataGridView6.Item(1, ii).Value = numrighe Then
                     If UNO = 0 Then
-                        Testo = Testo & Dett & "Sconto/Maggiorazione"
+                        Testo = Testo & Dett & "Sconto/Maggiorazione" & Chr(13) & Chr(10)
                     End If
                     UNO = 1
 
@@ -594,9 +596,9 @@ Partial Public Class FatturePA
                             Testo = Testo & Dett & "Dati SAL" & Chr(13) & Chr(10)
                             UNO = 1
                         End If
-                        Testo = Testo & Dett & Dett & "Riferimento Fase: " & DataGridView12.Item(1, mi).Value & Chr(13) & Chr(10)
+                        Testo = Testo & Dett & Dett & "Riferimento Fase: " & DataGridView12.Item(2, mi).Value & Chr(13) & Chr(10)
+                        Testo = Testo & Chr(13) & Chr(10)
                     End If
-                    Testo = Testo & Chr(13) & Chr(10)
                 Next
             End If
             UNO = 0
@@ -612,9 +614,9 @@ Partial Public Class FatturePA
                         Testo = Testo & Dett & Dett & "Numero DDT: " & DataGridView13.Item(3, mi).Value & Chr(13) & Chr(10)
                         Testo = Testo & Dett & Dett & "Data DDT: " & DataGridView13.Item(4, mi).Value & Chr(13) & Chr(10)
                         Testo = Testo & Dett & Dett & "Riferimento Numero Linea: " & DataGridView13.Item(5, mi).Value & Chr(13) & Chr(10)
+                        Testo = Testo & Chr(13) & Chr(10)
 
                     End If
-                    Testo = Testo & Chr(13) & Chr(10)
                 Next
             End If
 
@@ -725,10 +727,12 @@ Partial Public Class FatturePA
 
             End If
 
+            Dim IntestLinee As Integer = 0
             For mi = 0 To DataGridView2.RowCount - 1
                 If DataGridView2.Item(1, mi).Value = numrighe Then
-                    If DataGridView2.RowCount < 2 Then
+                    If IntestLinee = 0 Then
                         Testo = Testo & "Dati relativi alle linee di dettaglio della fornitura" & Chr(13) & Chr(10)
+                        IntestLinee = 1
                     End If
 
                     Testo = Testo & Dett & "Nr. Linea: " & DataGridView2.Item(3, mi).Value & Chr(13) & Chr(10)
@@ -806,11 +810,9 @@ Partial Public Class FatturePA
                         Testo = Testo & Dett & Dett & "Riferimento Amministrazione: " & DataGridView2.Item(15, mi).Value & Chr(13) & Chr(10)
                     End If
 
-                End If
-
                 Testo = Testo & Chr(13) & Chr(10)
-                ' This runs for every detail row. Matching on both the document key and the line
-                ' number keeps the output to the current document's lines.
+                ' This runs for each detail row of the current document. Matching on both the
+                ' document key and the line number keeps the output to that line's data.
                 If DataGridView18.RowCount > 0 Then
                     UNO = 0
                     For ip = 0 To DataGridView18.RowCount - 1
@@ -835,6 +837,7 @@ Partial Public Class FatturePA
                     Next
                 End If
                 UNO = 0
+                End If
             Next
 
 
@@ -888,6 +891,7 @@ Partial Public Class FatturePA
                         For mu = 0 To DataGridView5.RowCount - 1 'IVA
                             If DataGridView2.Item(1, ii).Value = DataGridView5.Item(1, mu).Value Then
                                 IvaRiep = DataGridView5.Item(3, mu).Value
+                                AliqCassa = DataGridView5.Item(6, mu).Value.ToString
                             End If
                         Next
                         IvaRiep = IvaRiep / 100
@@ -985,11 +989,17 @@ Partial Public Class FatturePA
                                 Testo = Testo & Dett & "Arrotondamento: " & NumeroConDecimali(REDER15.Item(1)) & Chr(13) & Chr(10)
                             End If
 
-                            Testo = Testo & Dett & "Totale imponibile/importo: " & NumeroConDecimali(REDER15.Item(2) + IvaRiep) & Chr(13) & Chr(10)
-                            ' The tax is recomputed as (imponibile + IvaRiep) / 100 × rate rather
-                            ' than taken from SUM(Imposta). Example: 185 at 22 with IvaRiep 0
+                            If NumeroConDecimali(REDER14.Item(0)) = AliqCassa Then
+                                CassaRiep = IvaRiep
+                            Else
+                                CassaRiep = 0
+                            End If
+                            Testo = Testo & Dett & "Totale imponibile/importo: " & NumeroConDecimali(REDER15.Item(2) + CassaRiep) & Chr(13) & Chr(10)
+                            ' The tax is recomputed as (imponibile + CassaRiep) / 100 × rate rather
+                            ' than taken from SUM(Imposta); CassaRiep is the fund amount only at the
+                            ' fund's own rate. Example: 185 at 22 with CassaRiep 0
                             ' gives 40.7 before formatting.
-                            Testo = Testo & Dett & "Totale imposta: " & NumeroConDecimali(((REDER15.Item(2) + IvaRiep) / 100) * REDER14.Item(0)) & Chr(13) & Chr(10)
+                            Testo = Testo & Dett & "Totale imposta: " & NumeroConDecimali(((REDER15.Item(2) + CassaRiep) / 100) * REDER14.Item(0)) & Chr(13) & Chr(10)
 
                             ' Only the first returned row is read. The chargeability code and
                             ' legal reference of that one line stand for every line at this rate.
@@ -1075,11 +1085,13 @@ Partial Public Class FatturePA
                                     reader99 = comando99.ExecuteReader
                                     reader99.Read()
 
-                                    ' Here only "I" is described as immediate. Every other
-                                    ' non-empty code, "S" included, is labelled deferred.
+                                    ' Here "I" is described as immediate and "S" as split
+                                    ' payment. Every other non-empty code is labelled deferred.
                                     If reader99.Item(0) <> "" Then
                                         If reader99.Item(0) = "I" Then
                                             TestoSoc = " (esigibilità immediata)"
+                                        ElseIf reader99.Item(0) = "S" Then
+                                            TestoSoc = " (scissione dei pagamenti)"
                                         Else
                                             TestoSoc = " (esigibilità differita)"
                                         End If
@@ -1156,7 +1168,7 @@ Partial Public Class FatturePA
                         If DataGridView21.Item(9, p).Value <> "" Then
                             Testo = Testo & Dett & "Codice ufficio postale: " & DataGridView21.Item(9, p).Value & Chr(13) & Chr(10)
                         End If
-                        If DataGridView21.Item(4, p).Value <> "MP01" Or DataGridView21.Item(4, p).Value <> "MP16" Then
+                        If DataGridView21.Item(4, p).Value <> "MP01" And DataGridView21.Item(4, p).Value <> "MP16" Then
                             Testo = Testo & Dett & "Cognome quietanza: " & DataGridView21.Item(10, p).Value & Chr(13) & Chr(10)
                             Testo = Testo & Dett & "Nome quietanza: " & DataGridView21.Item(11, p).Value & Chr(13) & Chr(10)
                             Testo = Testo & Dett & "CFquietanza: " & DataGridView21.Item(12, p).Value & Chr(13) & Chr(10)
