@@ -393,7 +393,7 @@ Partial Public Class FatturePA
                 CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & "<Causale>" & DataGridView1.Item(14, j).Value & "</Causale>" & vbNewLine
             End If
             If DataGridView1.Item(15, j).Value <> "" Then
-                CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & "<Art.73>" & vbNewLine
+                CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & "<Art73>" & DataGridView1.Item(15, j).Value & "</Art73>" & vbNewLine
             End If
 
             CTRGenerale = CTRGenerale & Identato & Identato & Identato & "</DatiGeneraliDocumento>" & vbNewLine
@@ -413,8 +413,9 @@ Partial Public Class FatturePA
                 tempIdCodice = ""
 
                 For i As Integer = 0 To DataGridView7.RowCount - 1
-                    ' A DatiOrdineAcquisto block is opened for each row of this invoice.
-                    If DataGridView7.Item(1, i).Value = tempLinea Then
+                    ' A DatiOrdineAcquisto block is opened for the first row of each document of
+                    ' this invoice.
+                    If DataGridView7.Item(1, i).Value = tempLinea And PrimaRigaDocumento(DataGridView7, i) Then
                         CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & "<DatiOrdineAcquisto>" & vbNewLine
 
                         tempIdDocumento = DataGridView7.Item(3, i).Value
@@ -424,10 +425,10 @@ Partial Public Class FatturePA
                         tempIdCodice = DataGridView7.Item(7, i).Value
 
                         ' The RiferimentoNumeroLinea list is gathered in grid order from every row
-                        ' of the grid with the same IdDocumento, so one document can point at
+                        ' of this invoice with the same IdDocumento, so one document can point at
                         ' several invoice lines.
                         For k As Integer = 0 To DataGridView7.RowCount - 1
-                            If DataGridView7.Item(3, k).Value = tempIdDocumento Then
+                            If DataGridView7.Item(1, k).Value = tempLinea And DataGridView7.Item(3, k).Value = tempIdDocumento Then
                                 CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & Identato & "<RiferimentoNumeroLinea>" & DataGridView7.Item(2, k).Value & "</RiferimentoNumeroLinea>" & vbNewLine
                             End If
                         Next
@@ -462,7 +463,7 @@ Partial Public Class FatturePA
                 tempIdCodice = ""
 
                 For i As Integer = 0 To DataGridView8.RowCount - 1
-                    If DataGridView8.Item(1, i).Value = tempLinea Then
+                    If DataGridView8.Item(1, i).Value = tempLinea And PrimaRigaDocumento(DataGridView8, i) Then
                         CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & "<DatiContratto>" & vbNewLine
 
                         tempIdDocumento = DataGridView8.Item(3, i).Value
@@ -472,7 +473,7 @@ Partial Public Class FatturePA
                         tempIdCodice = DataGridView8.Item(7, i).Value
 
                         For k As Integer = 0 To DataGridView8.RowCount - 1
-                            If DataGridView8.Item(3, k).Value = tempIdDocumento Then
+                            If DataGridView8.Item(1, k).Value = tempLinea And DataGridView8.Item(3, k).Value = tempIdDocumento Then
                                 CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & Identato & "<RiferimentoNumeroLinea>" & DataGridView8.Item(2, k).Value & "</RiferimentoNumeroLinea>" & vbNewLine
                             End If
                         Next
@@ -505,7 +506,7 @@ Partial Public Class FatturePA
                 tempIdCodice = ""
 
                 For i As Integer = 0 To DataGridView9.RowCount - 1
-                    If DataGridView9.Item(1, i).Value = tempLinea Then
+                    If DataGridView9.Item(1, i).Value = tempLinea And PrimaRigaDocumento(DataGridView9, i) Then
                         CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & "<DatiConvenzione>" & vbNewLine
 
                         tempIdDocumento = DataGridView9.Item(3, i).Value
@@ -515,7 +516,7 @@ Partial Public Class FatturePA
                         tempIdCodice = DataGridView9.Item(7, i).Value
 
                         For k As Integer = 0 To DataGridView9.RowCount - 1
-                            If DataGridView9.Item(3, k).Value = tempIdDocumento Then
+                            If DataGridView9.Item(1, k).Value = tempLinea And DataGridView9.Item(3, k).Value = tempIdDocumento Then
                                 CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & Identato & "<RiferimentoNumeroLinea>" & DataGridView9.Item(2, k).Value & "</RiferimentoNumeroLinea>" & vbNewLine
                             End If
                         Next
@@ -548,7 +549,7 @@ Partial Public Class FatturePA
                 tempIdCodice = ""
 
                 For i As Integer = 0 To DataGridView10.RowCount - 1
-                    If DataGridView10.Item(1, i).Value = tempLinea Then
+                    If DataGridView10.Item(1, i).Value = tempLinea And PrimaRigaDocumento(DataGridView10, i) Then
                         CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & "<DatiRicezione>" & vbNewLine
 
                         tempIdDocumento = DataGridView10.Item(3, i).Value
@@ -558,7 +559,7 @@ Partial Public Class FatturePA
                         tempIdCodice = DataGridView10.Item(7, i).Value
 
                         For k As Integer = 0 To DataGridView10.RowCount - 1
-                            If DataGridView10.Item(3, k).Value = tempIdDocumento Then
+                            If DataGridView10.Item(1, k).Value = tempLinea And DataGridView10.Item(3, k).Value = tempIdDocumento Then
                                 CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & Identato & "<RiferimentoNumeroLinea>" & DataGridView10.Item(2, k).Value & "</RiferimentoNumeroLinea>" & vbNewLine
                             End If
                         Next
@@ -591,7 +592,7 @@ Partial Public Class FatturePA
                 tempIdCodice = ""
 
                 For i As Integer = 0 To DataGridView11.RowCount - 1
-                    If DataGridView11.Item(1, i).Value = tempLinea Then
+                    If DataGridView11.Item(1, i).Value = tempLinea And PrimaRigaDocumento(DataGridView11, i) Then
                         CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & "<DatiFattureCollegate>" & vbNewLine
 
                         tempIdDocumento = DataGridView11.Item(3, i).Value
@@ -601,7 +602,7 @@ Partial Public Class FatturePA
                         tempIdCodice = DataGridView11.Item(7, i).Value
 
                         For k As Integer = 0 To DataGridView11.RowCount - 1
-                            If DataGridView11.Item(3, k).Value = tempIdDocumento Then
+                            If DataGridView11.Item(1, k).Value = tempLinea And DataGridView11.Item(3, k).Value = tempIdDocumento Then
                                 CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & Identato & "<RiferimentoNumeroLinea>" & DataGridView11.Item(2, k).Value & "</RiferimentoNumeroLinea>" & vbNewLine
                             End If
                         Next
@@ -627,7 +628,7 @@ Partial Public Class FatturePA
                 For i As Integer = 0 To DataGridView12.RowCount - 1
                     If DataGridView12.Item(1, i).Value = tempLinea Then
                         CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & "<DatiSAL>" & vbNewLine
-                        CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & Identato & "<RiferimentoFase>" & DataGridView12.Item(1, i).Value & "</RiferimentoFase>" & vbNewLine
+                        CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & Identato & "<RiferimentoFase>" & DataGridView12.Item(2, i).Value & "</RiferimentoFase>" & vbNewLine
                         CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & "</DatiSAL>" & vbNewLine
                     End If
                 Next
@@ -759,7 +760,7 @@ Partial Public Class FatturePA
                     CTRGenerale = CTRGenerale & Identato & Identato & Identato & "<DettaglioLinee>" & vbNewLine
 
                     CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & "<NumeroLinea>" & DataGridView2.Item(3, i).Value & "</NumeroLinea>" & vbNewLine
-                    CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & "<Descrizione>" & DataGridView2.Item(5, i).Value & "</Descrizione>" & vbNewLine
+                    CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & "<Descrizione>" & ("" & DataGridView2.Item(5, i).Value).Replace("&", "&amp;").Replace("<", "&lt;").Replace(">", "&gt;") & "</Descrizione>" & vbNewLine
 
                     ' Several CodiceArticolo blocks may belong to one line. They are written in
                     ' DataGridView3 order.
@@ -870,6 +871,7 @@ Partial Public Class FatturePA
             ' Reset for every invoice, so fund amounts from one invoice never reach the next
             ' invoice's summary.
             Dim SpeseAccessorie As Double
+            Dim AliquotaCassa As String = ""
 
             SpeseAccessorie = 0
 
@@ -927,6 +929,7 @@ Partial Public Class FatturePA
                         For k As Integer = 0 To DataGridView5.RowCount - 1
                             If DataGridView2.Item(1, i).Value = DataGridView5.Item(1, k).Value Then
                                 SpeseAccessorie = DataGridView5.Item(3, k).Value
+                                AliquotaCassa = Convert.ToString(DataGridView5.Item(6, k).Value)
                             End If
                         Next
                         SpeseAccessorie = SpeseAccessorie / 100
@@ -1026,11 +1029,14 @@ Partial Public Class FatturePA
                                 CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & "<Arrotondamento>" & NumeroConDecimali(objRead1FatturaPA(1)) & "</Arrotondamento>" & vbNewLine
                             End If
                             ' The summary does not use SUM(Imposta). The tax is recomputed from
-                            ' the summed taxable amount plus SpeseAccessorie. For example, lines
+                            ' the summed taxable amount plus SpeseAccessorie when this is the
+                            ' fund's rate. For example, lines
                             ' of 60 and 40 at rate 10, with SpeseAccessorie at 0, give (100 / 100)
                             ' * 10 = 10, whatever the stored per-line taxes add up to.
-                            CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & "<ImponibileImporto>" & NumeroConDecimali(objRead1FatturaPA(2) + SpeseAccessorie) & "</ImponibileImporto>" & vbNewLine
-                            CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & "<Imposta>" & NumeroConDecimali(((objRead1FatturaPA(2) + SpeseAccessorie) / 100) * objReadAliquote(0)) & "</Imposta>" & vbNewLine
+                            Dim SpeseAliquota As Double = 0
+                            If Val(AliquotaCassa) = objReadAliquote(0) Then SpeseAliquota = SpeseAccessorie
+                            CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & "<ImponibileImporto>" & NumeroConDecimali(objRead1FatturaPA(2) + SpeseAliquota) & "</ImponibileImporto>" & vbNewLine
+                            CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & "<Imposta>" & NumeroConDecimali(((objRead1FatturaPA(2) + SpeseAliquota) / 100) * objReadAliquote(0)) & "</Imposta>" & vbNewLine
 
                             ' EsigibilitaIVA and the normative reference come from the first row
                             ' the query returns for this rate. Differing values on other rows with
@@ -1282,5 +1288,14 @@ Partial Public Class FatturePA
         ' The result, either XML or the notice, is handed over through VARTextbox172.
         VARTextbox172 = CTRGenerale
     End Sub
+
+    Private Function PrimaRigaDocumento(ByVal Griglia As System.Windows.Forms.DataGridView, ByVal Riga As Integer) As Boolean
+        For k As Integer = 0 To Riga - 1
+            If Griglia.Item(1, k).Value = Griglia.Item(1, Riga).Value And Griglia.Item(3, k).Value = Griglia.Item(3, Riga).Value Then
+                Return False
+            End If
+        Next
+        Return True
+    End Function
 
 End Class
