@@ -367,6 +367,7 @@ Partial Public Class FatturePA
         With DataGridView4
             .Rows.Add(1)
             numerofattura()
+            TextBox75.Text = CInt(TextBox75.Text) + .RowCount - 1
             .Item(0, .RowCount - 1).Value = .RowCount
             .Item(1, .RowCount - 1).Value = .RowCount
             .Item(2, .RowCount - 1).Value = TextBox75.Text & TextBox339.Text
@@ -456,9 +457,11 @@ Partial Public Class FatturePA
             End If
 
             If DataGridView4.RowCount > DataGridView4.CurrentRow.Index Then
-                For i = DataGridView4.RowCount To DataGridView4.RowCount - 1
-                    DataGridView4.Item(1, i).Value = DataGridView4.Item(1, i).Value - 1
-                    DataGridView4.Item(2, i).Value = DataGridView4.Item(2, i).Value - 1
+                ' Only the numbers move down: column 1 stays the key that the other grids keep
+                ' for each invoice. The number keeps its series letters.
+                For i = DataGridView4.CurrentRow.Index + 1 To DataGridView4.RowCount - 1
+                    Dim Numero As Integer = Val(DataGridView4.Item(2, i).Value)
+                    DataGridView4.Item(2, i).Value = Numero - 1 & Mid(DataGridView4.Item(2, i).Value, Len(CStr(Numero)) + 1)
                 Next
             End If
             ' The invoice list is rebuilt from column 1 of the grid. When the invoice being
@@ -468,7 +471,7 @@ Partial Public Class FatturePA
                 Scelta = ComboBox24.Text
                 ComboBox24.Items.Clear()
                 For ii As Integer = 0 To DataGridView4.RowCount - 1
-                    ComboBox24.Items.Add(DataGridView4.Item(1, ii).Value)
+                    If ii <> DataGridView4.CurrentRow.Index Then ComboBox24.Items.Add(DataGridView4.Item(1, ii).Value)
                 Next
                 ComboBox24.SelectedItem = Scelta
             Else
@@ -476,12 +479,12 @@ Partial Public Class FatturePA
                 Scelta = ComboBox24.Text
                 ComboBox24.Items.Clear()
                 For ii As Integer = 0 To DataGridView4.RowCount - 1
-                    ComboBox24.Items.Add(DataGridView4.Item(1, ii).Value)
+                    If ii <> DataGridView4.CurrentRow.Index Then ComboBox24.Items.Add(DataGridView4.Item(1, ii).Value)
                 Next
                 ' TextBox41 is emptied before the selection changes, so the ComboBox24 handler
                 ' accepts the new item without asking.
                 TextBox41.Text = ""
-                ComboBox24.SelectedIndex = ComboBox24.SelectionStart
+                If ComboBox24.Items.Count > 0 Then ComboBox24.SelectedIndex = ComboBox24.SelectionStart
             End If
 
             DataGridView4.Rows.RemoveAt(DataGridView4.CurrentRow.Index)
@@ -649,7 +652,7 @@ Partial Public Class FatturePA
 
     End Sub
 
-    Private Sub TextBox90_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox90.MouseLeave
+    Private Sub TextBox90_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox90.Leave
         TextBox90.Text = NumeroConDecimali(TextBox90.Text)
     End Sub
 
