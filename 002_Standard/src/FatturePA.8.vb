@@ -80,19 +80,19 @@ Partial Public Class FatturePA
                 ' invoice is added without that check.
                 If MsgBox("I Dati della Fattura Principale della fattura " & TextBox41.Text & " risultano già inseriti." & vbNewLine & "Sovrascrivere i dati?", vbYesNo) = vbYes Then
 
-                    'cancella articolo precedentemente inserito
-                    For I = DataGridView21.RowCount - 1 To 0 Step -1
-                        ' Walking from the last row down keeps RemoveAt from shifting rows that
-                        ' have not been visited yet. Every payment row of this invoice is removed.
-                        If DataGridView21.Item(1, I).Value = TextBox41.Text Then
-                            DataGridView21.Rows.RemoveAt(I)
-                        End If
-                    Next
-
                     'controllo dati inseriti
                     If VerificaDatiPagamento() = False Then
                         MsgBox("Attenzione! I dati non sono corretti, controllare e riprovare.", MsgBoxStyle.Exclamation)
                     Else
+                        'cancella articolo precedentemente inserito
+                        For I = DataGridView21.RowCount - 1 To 0 Step -1
+                            ' Walking from the last row down keeps RemoveAt from shifting rows that
+                            ' have not been visited yet. Every payment row of this invoice is removed.
+                            If DataGridView21.Item(1, I).Value = TextBox41.Text Then
+                                DataGridView21.Rows.RemoveAt(I)
+                            End If
+                        Next
+
                         'vai avanti
                         InserisciDatiPagamento()
                         ResetDatiPagamento()
@@ -375,7 +375,7 @@ Partial Public Class FatturePA
 
     Public Sub EncodeFile(ByVal srcFile As String, ByVal destfile As String)
 
-        Dim readInFile As FileStream = New FileStream(srcFile, FileMode.Open)
+        Dim readInFile As FileStream = New FileStream(srcFile, FileMode.Open, FileAccess.Read)
         ' A VB array is declared by its upper bound, so Length - 1 gives exactly Length bytes. An
         ' empty file gives an empty array and an empty base64 string. CInt throws
         ' OverflowException for files over Integer.MaxValue bytes.
@@ -437,7 +437,7 @@ Partial Public Class FatturePA
 
     Private Sub DataGridView21_CellMouseDown(ByVal sender As Object, ByVal e As DataGridViewCellMouseEventArgs) Handles DataGridView21.CellMouseDown
 
-        If e.Button = Windows.Forms.MouseButtons.Right Then
+        If e.Button = Windows.Forms.MouseButtons.Right AndAlso DataGridView21.CurrentRow IsNot Nothing Then
             If MsgBox("ATTENZIONE!!!" & vbNewLine & "Eliminare Dati Pagamento ID_Riga " & DataGridView21.Item(0, DataGridView21.CurrentRow.Index).Value & "?", vbYesNo) = vbYes Then
                 DataGridView21.Rows.RemoveAt(DataGridView21.CurrentRow.Index)
             End If
@@ -447,7 +447,7 @@ Partial Public Class FatturePA
 
     Private Sub DataGridView22_CellMouseDown(ByVal sender As Object, ByVal e As DataGridViewCellMouseEventArgs) Handles DataGridView22.CellMouseDown
 
-        If e.Button = Windows.Forms.MouseButtons.Right Then
+        If e.Button = Windows.Forms.MouseButtons.Right AndAlso DataGridView22.CurrentRow IsNot Nothing Then
             If MsgBox("ATTENZIONE!!!" & vbNewLine & "Eliminare Allegato ID_Riga " & DataGridView22.Item(0, DataGridView22.CurrentRow.Index).Value & "?", vbYesNo) = vbYes Then
                 DataGridView22.Rows.RemoveAt(DataGridView22.CurrentRow.Index)
             End If
@@ -623,8 +623,11 @@ Partial Public Class FatturePA
         DBReaderTrova = CmdTrova.ExecuteReader()
 
         DBReaderTrova.Read()
-        DOCtrovato = DBReaderTrova(0)
-        DBReaderTrova.Close()
+        Try
+            DOCtrovato = DBReaderTrova(0)
+        Finally
+            DBReaderTrova.Close()
+        End Try
 
         ' From here on, any failure, including a missing or null Firmata value, is reported as not
         ' signed.
@@ -649,6 +652,7 @@ Partial Public Class FatturePA
             End If
 
         Catch ex As Exception
+            If DBReaderTrova IsNot Nothing AndAlso Not DBReaderTrova.IsClosed Then DBReaderTrova.Close()
             Return False
             'fattura non firmata
         End Try
