@@ -49,6 +49,7 @@ Partial Public Class FatturePA
             ' A signed document is never deleted or rewritten; the method stops before any change.
             If DocumentoFirmato() = True Then
                 MsgBox("Il Documento è già stato firmato!" & Chr(13) & Chr(10) & "Impossibile Modificarlo!", MsgBoxStyle.Exclamation)
+                objConnection.Close()
                 Exit Sub
             End If
             Select Case MsgBox("Salvare le modifiche del documento N°:" & TextBox57.Text & ", Anno:" & TextBox147.Text & "?", MsgBoxStyle.YesNo)
@@ -69,11 +70,13 @@ Partial Public Class FatturePA
                             SbloccaFattureOnline()
                         End If
                         Me.Close()
+                        objConnection.Close()
                         Exit Sub
                     End If
                     SalvaDOC()
                     SalvaFtPA()
                 Case Else
+                    objConnection.Close()
                     Exit Sub
             End Select
         Else
@@ -88,11 +91,13 @@ Partial Public Class FatturePA
                             SbloccaFattureOnline()
                         End If
                         Me.Close()
+                        objConnection.Close()
                         Exit Sub
                     End If
                     SalvaDOC()
                     SalvaFtPA()
                 Case Else
+                    objConnection.Close()
                     Exit Sub
             End Select
 
