@@ -43,9 +43,8 @@ Partial Public Class FatturePAFast
         ' Drawn first so that all later text lands on top of the background form.
         e.Graphics.DrawImage(ArcImg.PictureBox1.Image, 0, 0, 800, 1200)
         Dim selectComand1, LogoFatture As String
-        ' From here on, any error jumps to L0. That skips setting HasMorePages and closing the
-        ' connection. Before this line, errors such as opening the connection or drawing the
-        ' background are skipped silently.
+        ' From here on, any error jumps to L0. That skips setting HasMorePages. Before this line,
+        ' errors such as opening the connection or drawing the background are skipped silently.
         On Error GoTo L0
         selectComand1 = "Select * FROM DatiFatture "
         cmd23 = New OleDbCommand(selectComand1, objConnection)
@@ -58,7 +57,9 @@ Partial Public Class FatturePAFast
         ' With a logo file present, the issuer lines go under the logo in small bold at y 111-151.
         ' Without it, they take the top-left area in the larger bold font.
         If System.IO.File.Exists(LogoFatture) Then
-            e.Graphics.DrawImage(Image.FromFile(LogoFatture), 40, 10, 200, 100)
+            Dim logoImg As Image = Image.FromFile(LogoFatture)
+            e.Graphics.DrawImage(logoImg, 40, 10, 200, 100)
+            logoImg.Dispose()
 
             testo = riga_scritte4.Item(1).ToString
             e.Graphics.DrawString(testo, WdtFontPiva, Brushes.Black, 40, 111)
@@ -284,7 +285,7 @@ Partial Public Class FatturePAFast
 
                     ' Splitting on "," assumes ToString writes a decimal comma, so the current
                     ' culture must use one. A value with no decimals gets ",00" added.
-                    stotdata = fivato1.ToString.Substring(0, (fivato1.ToString.IndexOf(",") + 2))
+                    stotdata = fivato1.ToString.Substring(0, Math.Min(fivato1.ToString.IndexOf(",") + 3, fivato1.ToString.Length))
                     If UBound(Split(fivato1, ",")) = 1 Then
                         If stotdata.LastIndexOf(",") = stotdata.Length - 2 Then
                             ColWidth = 10 : Append = "0"
@@ -305,7 +306,7 @@ Partial Public Class FatturePAFast
                     ' Rounds to cents, with halves going away from zero, so 1,225 becomes 1,23
                     ' rather than 1,22.
                     tttote1 = Math.Round(tttote1, 2, MidpointRounding.AwayFromZero)
-                    ss3 = tttote1.ToString.Substring(0, (tttote1.ToString.IndexOf(",") + 2))
+                    ss3 = tttote1.ToString.Substring(0, Math.Min(tttote1.ToString.IndexOf(",") + 3, tttote1.ToString.Length))
                     If UBound(Split(tttote1, ",")) = 1 Then
                         If ss3.LastIndexOf(",") = ss3.Length - 2 Then
                             ColWidth = 10 : Append = "0"
@@ -319,7 +320,7 @@ Partial Public Class FatturePAFast
                     End If
                     e.Graphics.DrawString(tttote1 & Append, WdtFontEntete, Brushes.Black, 300 - (tttote1.ToString.Length * 5) + ColWidth, 873)
 
-                    ss3 = fivato2.ToString.Substring(0, (fivato2.ToString.IndexOf(",") + 2))
+                    ss3 = fivato2.ToString.Substring(0, Math.Min(fivato2.ToString.IndexOf(",") + 3, fivato2.ToString.Length))
                     If UBound(Split(fivato2, ",")) = 1 Then
                         If ss3.LastIndexOf(",") = ss3.Length - 2 Then
                             ColWidth = 10 : Append = "0"
@@ -337,7 +338,7 @@ Partial Public Class FatturePAFast
                     '**************************************************************************************************************
                     tttote2 = (fivato2 - fivato2IN) / 100 * FIVA2
                     tttote2 = Math.Round(tttote2, 2, MidpointRounding.AwayFromZero)
-                    ss3 = tttote2.ToString.Substring(0, (tttote2.ToString.IndexOf(",") + 2))
+                    ss3 = tttote2.ToString.Substring(0, Math.Min(tttote2.ToString.IndexOf(",") + 3, tttote2.ToString.Length))
                     If UBound(Split(tttote2, ",")) = 1 Then
                         If ss3.LastIndexOf(",") = ss3.Length - 2 Then
                             ColWidth = 10 : Append = "0"
@@ -352,7 +353,7 @@ Partial Public Class FatturePAFast
                     e.Graphics.DrawString(tttote2 & Append, WdtFontEntete, Brushes.Black, 300 - (ss3.ToString.Length * 5) + ColWidth, 895)
 
 
-                    ss3 = fivato3.ToString.Substring(0, (fivato3.ToString.IndexOf(",") + 2))
+                    ss3 = fivato3.ToString.Substring(0, Math.Min(fivato3.ToString.IndexOf(",") + 3, fivato3.ToString.Length))
                     If UBound(Split(fivato3, ",")) = 1 Then
                         If ss3.LastIndexOf(",") = ss3.Length - 2 Then
                             ColWidth = 10 : Append = "0"
@@ -371,7 +372,7 @@ Partial Public Class FatturePAFast
                     tttote3 = (fivato3 - fivato3IN) / 100 * FIVA3
                     tttote3 = Math.Round(tttote3, 2, MidpointRounding.AwayFromZero)
 
-                    ss3 = tttote3.ToString.Substring(0, (tttote3.ToString.IndexOf(",") + 2))
+                    ss3 = tttote3.ToString.Substring(0, Math.Min(tttote3.ToString.IndexOf(",") + 3, tttote3.ToString.Length))
                     If UBound(Split(tttote3, ",")) = 1 Then
                         If ss3.LastIndexOf(",") = ss3.Length - 2 Then
                             ColWidth = 10 : Append = "0"
@@ -386,7 +387,7 @@ Partial Public Class FatturePAFast
                     e.Graphics.DrawString(tttote3 & Append, WdtFontEntete, Brushes.Black, 300 - (ss3.ToString.Length * 5) + ColWidth, 917)
 
 
-                    ss3 = fivato4.ToString.Substring(0, (fivato4.ToString.IndexOf(",") + 2))
+                    ss3 = fivato4.ToString.Substring(0, Math.Min(fivato4.ToString.IndexOf(",") + 3, fivato4.ToString.Length))
                     If UBound(Split(ss3, ",")) = 1 Then
                         If ss3.LastIndexOf(",") = ss3.Length - 2 Then
                             ColWidth = 10 : Append = "0"
@@ -404,7 +405,7 @@ Partial Public Class FatturePAFast
                     '**************************************************************************************************************
                     tttote4 = (fivato4 - fivato4IN) / 100 * FIVA4
                     tttote4 = Math.Round(tttote4, 2, MidpointRounding.AwayFromZero)
-                    ss3 = tttote4.ToString.Substring(0, (tttote4.ToString.IndexOf(",") + 2))
+                    ss3 = tttote4.ToString.Substring(0, Math.Min(tttote4.ToString.IndexOf(",") + 3, tttote4.ToString.Length))
                     If UBound(Split(tttote4, ",")) = 1 Then
                         If ss3.LastIndexOf(",") = ss3.Length - 2 Then
                             ColWidth = 10 : Append = "0"
@@ -425,7 +426,7 @@ Partial Public Class FatturePAFast
             ' FIVA1..FIVA4 are left out of every total.
             tttimponi = fivato1IN + fivato2IN + fivato3IN + fivato4IN
 
-            ss3 = tttimponi.ToString.Substring(0, (tttimponi.ToString.IndexOf(",") + 2))
+            ss3 = tttimponi.ToString.Substring(0, Math.Min(tttimponi.ToString.IndexOf(",") + 3, tttimponi.ToString.Length))
             If UBound(Split(tttimponi, ",")) = 1 Then
                 If ss3.LastIndexOf(",") = ss3.Length - 2 Then
                     ColWidth = 10 : Append = "0"
@@ -444,7 +445,7 @@ Partial Public Class FatturePAFast
             Dim tott As Double
             TotaleDocu = fivato1 + fivato2 + fivato3 + fivato4
 
-            ss2 = TotaleDocu.ToString.Substring(0, (TotaleDocu.ToString.IndexOf(",") + 2))
+            ss2 = TotaleDocu.ToString.Substring(0, Math.Min(TotaleDocu.ToString.IndexOf(",") + 3, TotaleDocu.ToString.Length))
             If UBound(Split(TotaleDocu, ",")) = 1 Then
                 If ss2.LastIndexOf(",") = ss2.Length - 2 Then
                     ColWidth = 10 : Append = "0"
@@ -461,7 +462,7 @@ Partial Public Class FatturePAFast
             ' The difference between column 5 and column 7 sums is printed at the right of the
             ' totals row.
             tott = TotaleDocu - tttimponi
-            ss1 = tott.ToString.Substring(0, (tott.ToString.IndexOf(",") + 2))
+            ss1 = tott.ToString.Substring(0, Math.Min(tott.ToString.IndexOf(",") + 3, tott.ToString.Length))
             If UBound(Split(tott, ",")) = 1 Then
                 If ss1.LastIndexOf(",") = ss1.Length - 2 Then
                     ColWidth = 10 : Append = "0"
@@ -476,7 +477,7 @@ Partial Public Class FatturePAFast
             e.Graphics.DrawString(tott & Append, WdtFontEntete, Brushes.Black, 700 - (tott.ToString.Length * 5) + ColWidth, 807)
 
             Totiva1 = tttote1 + tttote2 + tttote3 + tttote4
-            StotIva = Totiva1.ToString.Substring(0, (Totiva1.ToString.IndexOf(",") + 2))
+            StotIva = Totiva1.ToString.Substring(0, Math.Min(Totiva1.ToString.IndexOf(",") + 3, Totiva1.ToString.Length))
             If UBound(Split(Totiva1, ",")) = 1 Then
                 If StotIva.LastIndexOf(",") = StotIva.Length - 2 Then
                     ColWidth = 10 : Append = "0"
@@ -526,6 +527,10 @@ Partial Public Class FatturePAFast
         End If
 
 L0:
+        If riga_scritte4 IsNot Nothing AndAlso Not riga_scritte4.IsClosed Then riga_scritte4.Close()
+        If objConnection.State = ConnectionState.Open Then
+            objConnection.Close()
+        End If
         ' Also reached on the normal path, where Err.Number is 0 and nothing is shown. Err.Erl
         ' reports numbered-label lines only, so it logs 0 here. Date and time are written without
         ' zero padding.
@@ -533,6 +538,12 @@ L0:
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             File.AppendAllText(Application.StartupPath & "\Error.log", Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl() & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
         End If
+        WrHieFont.Dispose()
+        WdtFontPageNum.Dispose()
+        WdtFontCliente.Dispose()
+        WdtFontEntete.Dispose()
+        WdtFont15.Dispose()
+        WdtFontPiva.Dispose()
     End Sub
 
 End Class
