@@ -35,15 +35,6 @@ Partial Public Class FatturePAFast
         Dim IdDOC As Integer
         IdDOC = CInt(objReader2.Item(0))
         objReader2.Close()
-        ' When the transmission type changed during the edit, electronic invoices are also removed
-        ' by number and year. This runs before the DOC-based count, so rows deleted here are not
-        ' counted or walked below.
-        If TipoTrasmissionePreModifica <> TipoTrasmissione Then
-            Dim objCommand6 As System.Data.OleDb.OleDbCommand
-            Dim objDataset6 As System.Data.OleDb.OleDbDataAdapter
-            objCommand6 = New System.Data.OleDb.OleDbCommand("DELETE * FROM FattureElettroniche" + TipoTrasmissioneRicerca + " WHERE Numero=" & NumeroI & " AND Anno=" & AnnoI & "", objConnection)
-            objDataset6 = objCommand6.ExecuteScalar
-        End If
 
         Dim objCommand3 As System.Data.OleDb.OleDbCommand
         Dim objReader3 As System.Data.OleDb.OleDbDataReader
@@ -77,12 +68,12 @@ Partial Public Class FatturePAFast
                     ' the value stays inside the SQL string literal.
                     objCommand15 = New System.Data.OleDb.OleDbCommand("SELECT ID FROM Fatture" + TipoTrasmissioneRicerca + " WHERE Numero=" & objReader11.Item(2) & " AND ANNO=" & objReader11.Item(3) & " AND Numerazione='" & objReader11.Item(6).ToString.Replace("'", "''") & "'", objConnection)
                     objReader15 = objCommand15.ExecuteReader
-                    objReader15.Read()
-                    IdFTTer = CInt(objReader15.Item(0))
+                    If objReader15.Read() Then
+                        IdFTTer = CInt(objReader15.Item(0))
+                    End If
                     objReader15.Close()
                 Catch ex As Exception
                 End Try
-                objReader11.Close()
                 Dim objCommand2 As System.Data.OleDb.OleDbCommand
                 Dim objDataset2 As System.Data.OleDb.OleDbDataAdapter
                 ' The electronic invoice row goes first. The statements that follow clear every
@@ -202,7 +193,17 @@ Partial Public Class FatturePAFast
                 objCommand11B = New System.Data.OleDb.OleDbCommand("DELETE * FROM FattureElettroniche" + TipoTrasmissioneRicerca + "IntestazioneSalvaTI WHERE IDFattura=" & IdFT & "", objConnection)
                 objDataset11B = objCommand11B.ExecuteScalar
             Next iTer
+            objReader11.Close()
 
+        End If
+        ' When the transmission type changed during the edit, electronic invoices are also removed
+        ' by number and year. This runs after the DOC-based walk, so rows linked to the document
+        ' have already had their child records removed above.
+        If TipoTrasmissionePreModifica <> TipoTrasmissione Then
+            Dim objCommand6 As System.Data.OleDb.OleDbCommand
+            Dim objDataset6 As System.Data.OleDb.OleDbDataAdapter
+            objCommand6 = New System.Data.OleDb.OleDbCommand("DELETE * FROM FattureElettroniche" + TipoTrasmissioneRicerca + " WHERE Numero=" & NumeroI & " AND Anno=" & AnnoI & "", objConnection)
+            objDataset6 = objCommand6.ExecuteScalar
         End If
     End Sub
 
