@@ -290,7 +290,7 @@ Partial Public Class FatturePAFast
             StringaAnnoA5 = Date.Today.Year
             ' Takes the first four characters of a yyyy-MM-dd date as the year. A blank box or the
             ' "AAAA-MM-GG" placeholder keeps the current year.
-            If TextBox74.Text <> "" And TextBox74.Text <> "AAAA-MM-GG" Then StringaAnnoA5 = TextBox74.Text.Substring(0, 4)
+            If TextBox74.Text.Length >= 4 And TextBox74.Text <> "AAAA-MM-GG" Then StringaAnnoA5 = TextBox74.Text.Substring(0, 4)
 
             If objConnection.State = ConnectionState.Closed Then objConnection.Open()
             Dim CercaMaxDoc As String = "SELECT count(*) FROM " & "FattureElettronichePA12" & " WHERE Anno=? AND Numerazione=?"
@@ -359,7 +359,7 @@ Partial Public Class FatturePAFast
                 myReaderA6.Read()
                 ' Column 17 of whichever DatiFatture row comes first. It stays empty when the
                 ' table has no rows.
-                EsercizioA5 = myReaderA6(17)
+                EsercizioA5 = myReaderA6(17).ToString
                 myReaderA6.Close()
             End If
 
