@@ -145,6 +145,9 @@ Partial Public Class FatturePAFast
             TextBox27.Text = ""
         End Try
         Try
+            If (objConnection.State = ConnectionState.Closed) Then
+                objConnection.Open()
+            End If
             Dim strSQL As Object
             strSQL = "Select count(*) FROM DatiFatture"
             Dim objCommand1 As New OleDbCommand(strSQL, objConnection)
@@ -260,9 +263,11 @@ Err_Section:
             Case 0
             Case Else
                 ' On error, the user is told and one line is appended to Error.log in the startup
-                ' folder. Exit Sub skips the connection close above.
+                ' folder. The reader and connection are closed before Exit Sub.
                 MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
                 My.Computer.FileSystem.WriteAllText(Application.StartupPath & "\Error.log", Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Erl() & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf, True)
+                If objReader IsNot Nothing AndAlso Not objReader.IsClosed Then objReader.Close()
+                If objConnection.State <> ConnectionState.Closed Then objConnection.Close()
                 Exit Sub
         End Select
     End Sub
@@ -319,6 +324,8 @@ Err_Section:
             Case Else
                 MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
                 My.Computer.FileSystem.WriteAllText(Application.StartupPath & "\Error.log", Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Erl() & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf, True)
+                If objReader IsNot Nothing AndAlso Not objReader.IsClosed Then objReader.Close()
+                If objConnection.State <> ConnectionState.Closed Then objConnection.Close()
                 Exit Sub
         End Select
     End Sub
