@@ -65,7 +65,7 @@ Partial Public Class FatturePAFast
         SystemCodeP = SystemCodeP + MyTab + MyTab + MyTab + MyTab + "<Anagrafica>" + vbNewLine
         ' Values are concatenated without XML escaping, so an ampersand in the name is rewritten.
         ' For example, A&B becomes A e B.
-        SystemCodeP = SystemCodeP + MyTab + MyTab + MyTab + MyTab + MyTab + "<Denominazione>" + TextBox13.Text.Replace("&", " e ") + "</Denominazione>" + vbNewLine
+        SystemCodeP = SystemCodeP + MyTab + MyTab + MyTab + MyTab + MyTab + "<Denominazione>" + TextBox13.Text.Replace("&", " e ").Replace("<", "&lt;").Replace(">", "&gt;") + "</Denominazione>" + vbNewLine
         SystemCodeP = SystemCodeP + MyTab + MyTab + MyTab + MyTab + "</Anagrafica>" + vbNewLine
         SystemCodeP = SystemCodeP + MyTab + MyTab + MyTab + MyTab + "<RegimeFiscale>" + TextBox22.Text + "</RegimeFiscale>" + vbNewLine
         SystemCodeP = SystemCodeP + MyTab + MyTab + MyTab + "</DatiAnagrafici>" + vbNewLine
@@ -102,7 +102,7 @@ Partial Public Class FatturePAFast
             SystemCodeP = SystemCodeP + MyTab + MyTab + MyTab + MyTab + "<CodiceFiscale>" + TextBox56.Text + "</CodiceFiscale>" + vbNewLine
         End If
         SystemCodeP = SystemCodeP + MyTab + MyTab + MyTab + MyTab + "<Anagrafica>" + vbNewLine
-        SystemCodeP = SystemCodeP + MyTab + MyTab + MyTab + MyTab + MyTab + "<Denominazione>" + TextBox54.Text.Replace("&", " e ") + "</Denominazione>" + vbNewLine
+        SystemCodeP = SystemCodeP + MyTab + MyTab + MyTab + MyTab + MyTab + "<Denominazione>" + TextBox54.Text.Replace("&", " e ").Replace("<", "&lt;").Replace(">", "&gt;") + "</Denominazione>" + vbNewLine
         SystemCodeP = SystemCodeP + MyTab + MyTab + MyTab + MyTab + "</Anagrafica>" + vbNewLine
         SystemCodeP = SystemCodeP + MyTab + MyTab + MyTab + "</DatiAnagrafici>" + vbNewLine
 
@@ -180,7 +180,7 @@ Partial Public Class FatturePAFast
             SystemCodeP = SystemCodeP + MyTab + MyTab + MyTab + MyTab + "<NumeroLinea>" + Int(row + 1).ToString + "</NumeroLinea>" + vbNewLine
             ' NumeroLinea counts from 1. A Nothing description cell throws here, and the whole
             ' build stops before TextBox172 is updated.
-            SystemCodeP &= MyTab + MyTab + MyTab + MyTab + "<Descrizione>" & DataGridView1.Item(3, row).Value.Replace("&", " e ") & "</Descrizione>" & vbNewLine
+            SystemCodeP &= MyTab + MyTab + MyTab + MyTab + "<Descrizione>" & DataGridView1.Item(3, row).Value.Replace("&", " e ").Replace("<", "&lt;").Replace(">", "&gt;") & "</Descrizione>" & vbNewLine
             SystemCodeP = SystemCodeP + MyTab + MyTab + MyTab + MyTab + "<Quantita>" + ControlloDecimali(DataGridView1.Item(1, row).Value.ToString).Replace(",", ".").Replace(".00.00", ".00") + "</Quantita>" + vbNewLine
             SystemCodeP &= MyTab + MyTab + MyTab + MyTab + "<UnitaMisura>" & DataGridView1.Item(0, row).Value & "</UnitaMisura>" & vbNewLine
             ' The unit price is derived as line total / quantity. For example, 30 over a quantity
@@ -205,6 +205,7 @@ Partial Public Class FatturePAFast
         ' With an empty grid, no DatiRiepilogo element is written at all.
         If DataGridView1.RowCount > 0 Then
             If objConnectionFTPA.State = ConnectionState.Closed Then objConnectionFTPA.Open()
+            Try
             ' The table is emptied on every run so that the summaries reflect only the current
             ' grid rows.
             var_selConnection = "DELETE * FROM DatiRiepilogoLinee"
@@ -254,8 +255,8 @@ Partial Public Class FatturePAFast
                 objCommand28 = New OleDbCommand(CType(var_selConnection, String), objConnectionFTPA)
                 objDataReader13 = objCommand28.ExecuteReader
                 ' The loop runs once per distinct rate counted above and reads the reader in step,
-                ' so the count query and this query must select the same set. All zero-rate
-                ' natures are written inside the single DatiRiepilogo block opened for rate 0.
+                ' so the count query and this query must select the same set. Each zero-rate
+                ' nature is written in its own DatiRiepilogo block.
                 For i = 0 To IV - 1
                     SystemCodeP = SystemCodeP + MyTab + MyTab + MyTab + "<DatiRiepilogo>" + vbNewLine
                     objDataReader13.Read()
@@ -312,6 +313,7 @@ Partial Public Class FatturePAFast
                         objCommand27 = New OleDbCommand(CType(var_selConnection, String), objConnectionFTPA)
                         objDataReader12 = objCommand27.ExecuteReader
                         For j = 0 To IV_Fuori_Natura - 1
+                            If j > 0 Then SystemCodeP = SystemCodeP + MyTab + MyTab + MyTab + "</DatiRiepilogo>" + vbNewLine + MyTab + MyTab + MyTab + "<DatiRiepilogo>" + vbNewLine
                             objDataReader12.Read()
                             ' Single quotes in the Natura value are doubled so the WHERE literal
                             ' matches the value stored by the insert.
@@ -343,7 +345,12 @@ Partial Public Class FatturePAFast
                 Next
                 objDataReader13.Close()
             End If
-            If objConnectionFTPA.State = ConnectionState.Open Then objConnectionFTPA.Close()
+            Finally
+                For Each rdr As OleDbDataReader In New OleDbDataReader() {objDataReader7, objDataReader9, objDataReader10, objDataReader11, objDataReader12, objDataReader13, objDataReader14, objDataReader15, objDataReader16}
+                    If rdr IsNot Nothing AndAlso Not rdr.IsClosed Then rdr.Close()
+                Next
+                If objConnectionFTPA.State = ConnectionState.Open Then objConnectionFTPA.Close()
+            End Try
         End If
 
         SystemCodeP = SystemCodeP + MyTab + MyTab + "</DatiBeniServizi>" + vbNewLine
