@@ -159,17 +159,21 @@ Partial Public Class FatturePAFast
                     ' One grid row is added per matching FattureElettroniche row for this document
                     ' and year. A document with none adds no row.
                     For i2 As Integer = 0 To cont - 1
+                        Dim rigaAggiunta As Integer = -1
                         Try
                             ' The row is added before its cells are filled. An exception in the
-                            ' swallowed block therefore leaves a partly filled row in the grid.
-                            Me.DataGridView4.Rows.Add(1)
+                            ' block removes the partly filled row again and is reported.
+                            rigaAggiunta = Me.DataGridView4.Rows.Add(1)
                             Me.DataGridView4(0, Me.DataGridView4.RowCount - 1).Value = rdr(0)
                             Me.DataGridView4(1, Me.DataGridView4.RowCount - 1).Value = rdr(2)
                             Me.DataGridView4(2, Me.DataGridView4.RowCount - 1).Value = rdr(1)
-                            cmd3 = New OleDbCommand("SELECT * FROM FattureElettroniche" + Me.TipoTrasmissioneRicerca + " WHERE DOC=? ORDER BY ID ASC", objConnection)
+                            cmd3 = New OleDbCommand("SELECT * FROM FattureElettroniche" + Me.TipoTrasmissioneRicerca + " WHERE DOC=? AND Anno=? ORDER BY ID ASC", objConnection)
                             cmd3.Parameters.AddWithValue("?", rdr(0))
+                            cmd3.Parameters.AddWithValue("?", Me.NumericUpDown1.Value)
                             rdr3 = cmd3.ExecuteReader
-                            rdr3.Read()
+                            For k As Integer = 0 To i2
+                                rdr3.Read()
+                            Next
                             Me.DataGridView4(3, Me.DataGridView4.RowCount - 1).Value = rdr3(0)
                             ' Column 4 is the number plus "/" and a suffix. CaricaDocumento strips
                             ' suffixes /PA to /PE from it and maps them to ComboBox6.
@@ -193,7 +197,8 @@ Partial Public Class FatturePAFast
                             Me.DataGridView4(6, Me.DataGridView4.RowCount - 1).Value = rdr4(6)
                             rdr4.Close()
                         Catch ex As Exception
-
+                            If rigaAggiunta >= 0 Then Me.DataGridView4.Rows.RemoveAt(rigaAggiunta)
+                            MsgBox(ex.Message)
                         End Try
                     Next
                 Next
@@ -336,7 +341,8 @@ Partial Public Class FatturePAFast
         RDR_FattInt.Close()
         If objConnection.State = ConnectionState.Closed Then objConnection.Open()
         ' Any failure in this block skips the rest of it. The document type and ritenuta fields
-        ' then keep their earlier values.
+        ' are then reset to their defaults and the error is reported.
+        Dim RDR_FattGenDoc As OleDbDataReader = Nothing
         Try
             strcmd = "SELECT ID,IDFattura,IDFatt,"
             strcmd = strcmd & "TipoDocumento,Divisa,Data,Numero,"
@@ -345,7 +351,7 @@ Partial Public Class FatturePAFast
             strcmd = strcmd & (" Causale,Art73 FROM FattureElettroniche" + TipoTrasmissione + "CorpoSalvaDatiGeneraliDG WHERE IDFattura=?")
             Dim CMD_FattGenDoc As New OleDbCommand(strcmd, objConnection)
             CMD_FattGenDoc.Parameters.AddWithValue("?", Me.DataGridView4(3, Me.DataGridView4.CurrentRow.Index).Value)
-            Dim RDR_FattGenDoc As OleDbDataReader = CMD_FattGenDoc.ExecuteReader
+            RDR_FattGenDoc = CMD_FattGenDoc.ExecuteReader
             RDR_FattGenDoc.Read()
             ' TD01 to TD06 map to ComboBox9 offsets 0 to 5. Any other code leaves the selection
             ' unchanged.
@@ -379,7 +385,14 @@ Partial Public Class FatturePAFast
             End If
             RDR_FattGenDoc.Close()
         Catch ex As Exception
-
+            If RDR_FattGenDoc IsNot Nothing AndAlso Not RDR_FattGenDoc.IsClosed Then RDR_FattGenDoc.Close()
+            Me.ComboBox9.SelectedIndex = Me.ComboBox9.SelectionStart
+            Me.CheckBox2.Checked = False
+            Me.ComboBox13.SelectedIndex = Me.ComboBox13.SelectionStart
+            Me.TextBox76.Text = "0.00"
+            Me.TextBox77.Text = "0.00"
+            Me.ComboBox14.SelectedIndex = Me.ComboBox14.SelectionStart
+            MsgBox(ex.Message)
         End Try
         If objConnection.State = ConnectionState.Closed Then objConnection.Open()
         strcmd = "SELECT count(*) FROM FattureElettroniche" + TipoTrasmissione + "CorpoSalvaDatiGeneraliCP WHERE IDFattura=?"
