@@ -103,7 +103,7 @@ Partial Public Class FatturePAFast
     ''' </summary>
     Function ControlloDecimali(ByVal Cifra) As String
         Dim Numero As String = Cifra.ToString.Replace(".", ",")
-        If Cifra.ToString.Contains(",") Then
+        If Numero.Contains(",") Then
 
 
             If Numero(Numero.Length - 2) = "," Then
