@@ -11,13 +11,15 @@ Partial Public Class FatturePAFast
 
     Dim TipoTrasmissioneRicerca As String
     Dim primocaricamento As Integer
+    Dim XMLGenerato As Boolean
 
 
     Private Sub Button11_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button11.Click
-        ' If the insert throws, the connection stays open and the confirmation message is skipped.
+        ' If the insert throws, the connection is still closed and the confirmation message is skipped.
         If objConnection.State = ConnectionState.Closed Then
             objConnection.Open()
         End If
+        Try
 
         Dim objCommand As System.Data.OleDb.OleDbCommand
         Dim objAdapter As System.Data.OleDb.OleDbDataAdapter
@@ -27,19 +29,22 @@ Partial Public Class FatturePAFast
         objCommand.Parameters.AddWithValue("@IBAN", TextBox196.Text)
         objAdapter = objCommand.ExecuteScalar
 
+        Finally
         If objConnection.State = ConnectionState.Open Then
             objConnection.Close()
         End If
+        End Try
         MsgBox("IBAN Salvato.", MsgBoxStyle.Information)
 
     End Sub
 
     Private Sub Button6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button6.Click
         If TextBox10.Text <> "" Then
-            ' The archive copy runs even when the folder dialog was cancelled, because Exit Sub
-            ' only leaves GenraXMLdaElenco.
+            ' The archive copy runs only when GenraXMLdaElenco has written the XML file.
             GenraXMLdaElenco()
-            SalvafilePerDirElenco()
+            If XMLGenerato Then
+                SalvafilePerDirElenco()
+            End If
         Else
             MsgBox("Nessun Documento Selezionato!", MsgBoxStyle.Exclamation)
         End If
@@ -47,6 +52,7 @@ Partial Public Class FatturePAFast
     End Sub
 
     Private Sub GenraXMLdaElenco()
+        XMLGenerato = False
         FolderBrowserDialog1.SelectedPath = Application.StartupPath
         Dim nomefile As String
 
@@ -66,6 +72,7 @@ Partial Public Class FatturePAFast
             End If
 
             File.AppendAllText(FolderBrowserDialog1.SelectedPath & "\" & nomefile, TextBox10.Text)
+            XMLGenerato = True
             MsgBox("File " & nomefile & " Generato.", MsgBoxStyle.Information)
         Else
 
