@@ -69,6 +69,12 @@ Partial Public Class FatturePAFast
                 TCP00.Dispose()
             Catch ex As Exception
                 TCP00.Dispose()
+                If objConnectionFTPA IsNot Nothing AndAlso objConnectionFTPA.State = ConnectionState.Open Then
+                    objConnectionFTPA.Close()
+                End If
+                If System.IO.File.Exists(Application.StartupPath & "\FTPADB.mdb") Then
+                    System.IO.File.Delete(Application.StartupPath & "\FTPADB.mdb")
+                End If
                 MsgBox("Il File necessario per le FtPA non è installato ed, al momento, non è possibile scaricarlo dalla rete!" & vbCrLf & "Controllare la connesisone ad internet e riprovare.", MsgBoxStyle.Critical)
                 Me.Close()
             End Try
@@ -205,7 +211,11 @@ Partial Public Class FatturePAFast
         End If
 
         Try
-            ComboBox10.SelectedItem = "AD"
+            If ComboBox10.Items.Contains("AD") Then
+                ComboBox10.SelectedItem = "AD"
+            Else
+                ComboBox10.SelectedItem = "  "
+            End If
         Catch ex As Exception
             ComboBox10.SelectedItem = "  "
         End Try
