@@ -60,9 +60,18 @@ Partial Public Class FatturePA
         Dir = objShell.NameSpace(Cartella)
 
         File = objShell.NameSpace(CartellaZip & NomeZip)
-        ' Flag 4 hides the shell's progress dialog. Every item in the record folder is copied into
-        ' the archive.
-        File.CopyHere(Dir.Items, 4)
+        ' Flag 4 hides the shell's progress dialog. Every item in the record folder except the ZIP
+        ' subfolder is copied into the archive, one at a time.
+        Dim Attesi As Integer = 0
+        For Each Elemento As Object In Dir.Items
+            If Not String.Equals(CStr(Elemento.Path).TrimEnd("\"c), Cartella & "ZIP", StringComparison.OrdinalIgnoreCase) Then
+                File.CopyHere(Elemento, 4)
+                Attesi += 1
+                Do While File.Items.Count < Attesi
+                    System.Threading.Thread.Sleep(100)
+                Loop
+            End If
+        Next
 
     End Sub
 
@@ -115,8 +124,7 @@ Partial Public Class FatturePA
 
 
             File.AppendAllText(Principale.PercorsoDati & "\ArchivioFtPA\iPdA\" & TextBox371.Text & "\iPdA_" & TextBox371.Text & ".hash", FileHASHSHA1(percorso))
-            FolderBrowserDialog3.ShowDialog()
-            File.Copy(Principale.PercorsoDati & "\ArchivioFtPA\iPdA\" & TextBox371.Text & "\iPdA_" & TextBox371.Text & ".hash", Path.Combine(FolderBrowserDialog3.SelectedPath, "iPdA_" & TextBox371.Text & ".hash"))
+            If FolderBrowserDialog3.ShowDialog() = DialogResult.OK Then File.Copy(Principale.PercorsoDati & "\ArchivioFtPA\iPdA\" & TextBox371.Text & "\iPdA_" & TextBox371.Text & ".hash", Path.Combine(FolderBrowserDialog3.SelectedPath, "iPdA_" & TextBox371.Text & ".hash"), True)
 
             If objConnection.State = ConnectionState.Closed Then
                 objConnection.Open()
