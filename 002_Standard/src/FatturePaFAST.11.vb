@@ -317,6 +317,10 @@ Partial Public Class FatturePAFast
     End Sub
 
     Private Sub EliminaFatturaElettronicaSelezionata()
+        If DataGridView4.CurrentRow Is Nothing Then
+            MsgBox("Nessuna Fattura Elettronica Selezionata.", MsgBoxStyle.Information)
+            Exit Sub
+        End If
         ' The delete is called with columns 2 and 1 of the row currently selected in
         ' DataGridView4.
         EliminaDoc(DataGridView4.Item(2, DataGridView4.CurrentRow.Index).Value, DataGridView4.Item(1, DataGridView4.CurrentRow.Index).Value)
