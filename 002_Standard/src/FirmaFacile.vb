@@ -102,7 +102,7 @@ Public Class FirmaFacile
             strSQL = "SELECT * FROM FirmaFacile WHERE IDCliente=?"
             Command = New OleDbCommand(strSQL, objConnection)
             Command.Parameters.AddWithValue("@IDCliente", IDCliente)
-            Dim DR3 As OleDbDataReader = Command.ExecuteReader
+            Using DR3 As OleDbDataReader = Command.ExecuteReader
             For I = 0 To (NumRec - 1)
                 DR3.Read()
                 DataGridView1.Rows.Add(1)
@@ -125,7 +125,7 @@ Public Class FirmaFacile
                 DataGridView1(4, I).Value = Conevtritore64Img(DR3.Item(5))
             Next I
 
-            DR.Close()
+            End Using
         End If
         '*****************************************
         'Chiude la Connessione
@@ -140,7 +140,9 @@ Public Class FirmaFacile
     Private Function GetBitmap(ByVal nomeFile As String) As Bitmap
         ' crea un'immagine dal percorso di un'immagine
         Using fs As New FileStream(nomeFile, FileMode.Open, FileAccess.Read)
-            GetBitmap = System.Drawing.Bitmap.FromStream(fs)
+            Using img As Image = System.Drawing.Bitmap.FromStream(fs)
+                GetBitmap = New Bitmap(img)
+            End Using
         End Using
     End Function
     Private Sub PBX_MouseDown(sender As Object, e As MouseEventArgs) Handles PBX.MouseDown
@@ -307,7 +309,7 @@ Public Class FirmaFacile
             TextBoxDocF.Text = OpenFileDialog1.FileName
         End If
         Try
-            PictureBoxDocF.LoadAsync(TextBoxDocF.Text)
+            PictureBoxDocF.Load(TextBoxDocF.Text)
 
         Catch ex As Exception
             TextBoxDocF.Text = ""
@@ -322,7 +324,7 @@ Public Class FirmaFacile
             TextBoxDocR.Text = OpenFileDialog2.FileName
         End If
         Try
-            PictureBoxDocR.LoadAsync(TextBoxDocR.Text)
+            PictureBoxDocR.Load(TextBoxDocR.Text)
         Catch ex As Exception
             TextBoxDocR.Text = ""
             MsgBox("File Non valido", MsgBoxStyle.Critical)
