@@ -13,6 +13,7 @@ Partial Public Class FatturePAFast
     Friend WithEvents Button51 As System.Windows.Forms.Button
     Friend WithEvents TextBox9 As System.Windows.Forms.TextBox
     Friend WithEvents TabControl1 As System.Windows.Forms.TabControl
+    Private DocumentoSalvato As Boolean
 
     Private Sub DataGridView1_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles DataGridView1.MouseDown
         On Error GoTo err_Form
@@ -158,9 +159,10 @@ err_Form:
     End Sub
     Private Sub Button52_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button52.Click
         GenraXML()
-        SalvafilePerDir()
+        If XMLGenerato Then SalvafilePerDir()
     End Sub
     Private Sub GenraXML()
+        XMLGenerato = False
         VisualizzazioneXML()
         ' An empty element such as "<Tag></Tag>" in the generated XML is taken as a sign of
         ' missing data.
@@ -190,6 +192,7 @@ err_Form:
             ' The name is the upper-cased ComboBox1 text, then TextBox3, an underscore, the
             ' sending number and ".xml".
             File.AppendAllText(FolderBrowserDialog1.SelectedPath & "\" & ComboBox1.Text.ToUpper & TextBox3.Text & "_" & ProgressivofileXML & ".xml", TextBox172.Text)
+            XMLGenerato = True
             MsgBox("File " & ComboBox1.Text.ToUpper & TextBox3.Text & "_" & ProgressivofileXML & ".xml Generato.", MsgBoxStyle.Information)
         Else
             MsgBox("Operazione Annullata. File XML non generato.", MsgBoxStyle.Information)
@@ -237,16 +240,17 @@ err_Form:
             MsgBox("Documento Modificato.", MsgBoxStyle.Information)
             If MsgBox("Generare il file XML?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                 GenraXML()
-                SalvafilePerDir()
+                If XMLGenerato Then SalvafilePerDir()
 
             End If
         Else
             SAVEDOCUMENTO()
+            If Not DocumentoSalvato Then Exit Sub
             RiempiElencoFatture()
             MsgBox("Documento Salvato.", MsgBoxStyle.Information)
             If MsgBox("Generare il file XML?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                 GenraXML()
-                SalvafilePerDir()
+                If XMLGenerato Then SalvafilePerDir()
 
             End If
         End If
@@ -368,6 +372,7 @@ err_Form:
 
     End Sub
     Private Sub SAVEDOCUMENTO()
+        DocumentoSalvato = False
 
         If objConnection.State = ConnectionState.Closed Then objConnection.Open()
 
@@ -394,6 +399,7 @@ err_Form:
         If MsgBox("Salvare il documento N°:" & TextBox57.Text & ", Anno:" & TextBox147.Text & "?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
             SalvaDOC()
             SalvaFtPR()
+            DocumentoSalvato = True
             If objConnection.State = ConnectionState.Open Then objConnection.Close()
         Else
         End If
