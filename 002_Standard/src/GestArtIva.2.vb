@@ -51,8 +51,8 @@ Riempi:
 
         Else
             ' With an empty table there is nothing to select, so saving a new entry is enabled
-            ' straight away.
-            Button3.Enabled = True
+            ' as soon as a name is present.
+            Button3.Enabled = (TextBox2.Text <> "")
 
         End If
 
@@ -68,6 +68,7 @@ Riempi:
         Exit Sub
 ErroreRiempi:
         If Err.Number <> 0 Then
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbNewLine & "Contattare il Fornitore del Software per segnalare l'errore.")
             ' The log file sits in the program folder and is created on the first append; the time
             ' is written as day/month/year and hour:minute, with no zero padding.
