@@ -14,8 +14,8 @@ Public Class GestArtIva
     End Sub
 
     Private Sub riempi()
-        ' On any error, execution jumps to Errori and skips the remaining steps, including closing
-        ' the connection; every method opens only when the state is Closed, so a connection left
+        ' On any error, execution jumps to Errori and skips the remaining steps; Errori then closes
+        ' the reader and the connection; every method opens only when the state is Closed, so a connection left
         ' open is reused.
         On Error GoTo Errori
 
@@ -48,8 +48,8 @@ Public Class GestArtIva
             ' Adds size empty rows in one call; they are filled by index below.
             DataGridView1.Rows.Add(size)
         Else
-            ' With an empty table, Salva Nuovo is enabled straight away.
-            Button3.Enabled = True
+            ' With an empty table, Salva Nuovo is enabled as soon as a name is present.
+            Button3.Enabled = (TextBox2.Text <> "")
         End If
 
 
@@ -68,6 +68,8 @@ Public Class GestArtIva
 ' This label is also reached on success, when Err.Number is 0 and nothing is reported.
 Errori:
         If Err.Number <> 0 Then
+            If rdr IsNot Nothing AndAlso Not rdr.IsClosed Then rdr.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             File.AppendAllText(Application.StartupPath & "\Error.log", Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - " & "Error Number: " & Err.Number & " Line:" & Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
         End If
