@@ -22,8 +22,8 @@ Public Class GestMisura
         Dim strSql As String
         Dim RecordCount, i As Integer
         DataGridView1.Rows.Clear()
-        ' The connection is opened only when closed. If an error skips the Close below, the next
-        ' call finds it open and reuses it.
+        ' The connection is opened only when closed. If an error skips the Close below, the error
+        ' handler closes the readers and the connection.
         If objConnection.State = ConnectionState.Closed Then
             objConnection.Open()
         End If
@@ -69,13 +69,16 @@ Public Class GestMisura
             Dim ErrFile As String = Application.StartupPath & "\Error.log"
             Dim Messaggio() As String = New String() {Date.Now.Day.ToString, "/", Date.Now.Month.ToString, "/", Date.Now.Year.ToString, " Ora:", Date.Now.Hour, ":", Date.Now.Minute, " - Error Number: ", Err.Number, " Line:", Err.Erl, " in Form ", Me.Name.ToString, " - Descrizione Tecnica: ", Err.Description, vbCrLf}
             IO.File.AppendAllText(ErrFile, String.Concat(Messaggio))
+            If drReaderC IsNot Nothing AndAlso Not drReaderC.IsClosed Then drReaderC.Close()
+            If drReader IsNot Nothing AndAlso Not drReader.IsClosed Then drReader.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             Exit Sub
         End If
     End Sub
 
     Private Sub DataGridView1_CellClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView1.CellClick
-        ' Clicking the last grid row never selects a unit; it only disables Elimina.
-        If DataGridView1.CurrentRow.Index <> DataGridView1.RowCount - 1 Then
+        ' Clicking the placeholder new row never selects a unit; it only disables Elimina.
+        If Not DataGridView1.CurrentRow.IsNewRow Then
             ' Selecting an existing unit turns off Salva Nuova until the new-name box changes
             ' again.
             Button3.Enabled = False
