@@ -44,11 +44,12 @@ Public Class GestMisura
         If objConnection.State = ConnectionState.Open Then
             objConnection.Close()
         End If
-' On Error jumps here from any failing step, leaving the connection open; each method reopens only
-' when the state is Closed, so the next call reuses it. On normal flow Err.Number is 0 and nothing
+' On Error jumps here from any failing step; the connection is then closed, which also closes any
+' reader still open, so the next call reopens it. On normal flow Err.Number is 0 and nothing
 ' is logged.
 L0:
         If Err.Number <> 0 Then
+            If objConnection.State <> ConnectionState.Closed Then objConnection.Close()
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf & _
                    "Contattare il Fornitore del Software per segnalare l'errore.")
 
