@@ -74,6 +74,9 @@ Public Class GestPagamento
             Exit Sub
         End If
 Message:
+        If myReader IsNot Nothing AndAlso Not myReader.IsClosed Then myReader.Close()
+        If lettore IsNot Nothing AndAlso Not lettore.IsClosed Then lettore.Close()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
         If Err.Number Then
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Const errlogfile As String = "\Error.log"
@@ -165,19 +168,29 @@ Message:
             objConnection.Open()
         End If
         Dim strmodello As Object
-        strmodello = "UPDATE Pagamento SET Nome=? WHERE Nome=?"
-        Dim comando As New OleDbCommand(strmodello, objConnection)
-        ' The new name must be added first and the old name second, matching the order of the "?"
-        ' in the statement.
-        comando.Parameters.AddWithValue("?", Me.TextBox2.Text)
-        comando.Parameters.AddWithValue("?", Me.TextBox1.Text)
-        Dim lettore As OleDbDataAdapter
-        lettore = comando.ExecuteScalar
+        ' The rename happens only when no other row already has the new name.
+        Dim cerca As New OleDbCommand("SELECT count(*) FROM Pagamento WHERE Nome=?", objConnection)
+        cerca.Parameters.AddWithValue("?", Me.TextBox2.Text)
+        Dim libero As Boolean = (cerca.ExecuteScalar = 0 Or StrComp(Me.TextBox1.Text, Me.TextBox2.Text, CompareMethod.Text) = 0)
+        If libero Then
+            strmodello = "UPDATE Pagamento SET Nome=? WHERE Nome=?"
+            Dim comando As New OleDbCommand(strmodello, objConnection)
+            ' The new name must be added first and the old name second, matching the order of the "?"
+            ' in the statement.
+            comando.Parameters.AddWithValue("?", Me.TextBox2.Text)
+            comando.Parameters.AddWithValue("?", Me.TextBox1.Text)
+            Dim lettore As OleDbDataAdapter
+            lettore = comando.ExecuteScalar
+        End If
 
         If objConnection.State = ConnectionState.Open Then
             objConnection.Close()
         End If
-        MsgBox("Il pagamento è stato modificato.", MsgBoxStyle.Information)
+        If libero Then
+            MsgBox("Il pagamento è stato modificato.", MsgBoxStyle.Information)
+        Else
+            MsgBox("Il pagamento è già presente.", MsgBoxStyle.Exclamation)
+        End If
         ' Rename stays disabled until a new name is typed again.
         Me.Button2.Enabled = False
         If Err.Number Then
