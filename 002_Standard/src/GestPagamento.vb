@@ -15,8 +15,8 @@ Public Class GestPagamento
     Private Sub riempi()
         On Error GoTo no
         DataGridView1.Rows.Clear()
-        ' An earlier error jumps past the Close call and can leave the connection open. Opening
-        ' only when closed keeps the next call from failing.
+        ' An error jumps past the Close call; the handler below then closes the connection and its
+        ' reader. Opening only when closed keeps the next call from failing.
         If (objConnection.State = ConnectionState.Closed) Then
             objConnection.Open()
         End If
@@ -55,6 +55,7 @@ Public Class GestPagamento
 ' This block also runs on success. There Err.Number is 0 and nothing is shown or logged.
 no:
         If Err.Number Then
+            If (objConnection.State = ConnectionState.Open) Then objConnection.Close()
             MsgBox("Unexpected error " & Str(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim logFileName As String
             logFileName = Application.StartupPath & "\Error.log"
@@ -140,16 +141,28 @@ no:
         End If
         TextBox1.Text = TextBox1.Text.Replace("'", "''")
         TextBox2.Text = TextBox2.Text.Replace("'", "''")
-        ' The match is on Nome, so every row with the old name is renamed.
-        Dim strSQL = "UPDATE Pagamento SET Nome='" & TextBox2.Text & "' WHERE Nome='" & TextBox1.Text & "'"
+        ' The rename happens only when no other row already has the new name.
+        Dim strSQL = "SELECT count(*) FROM Pagamento WHERE Nome=?"
         Dim objCommand As OleDbCommand = New OleDbCommand(strSQL, objConnection)
-        Dim Rs As OleDbDataAdapter = objCommand.ExecuteScalar
+        objCommand.Parameters.AddWithValue("?", TextBox2.Text.Replace("''", "'"))
+        Dim ID As Integer = objCommand.ExecuteScalar
+        Dim libero As Boolean = (ID = 0 Or StrComp(TextBox1.Text, TextBox2.Text, CompareMethod.Text) = 0)
+        If libero Then
+            ' The match is on Nome, so every row with the old name is renamed.
+            strSQL = "UPDATE Pagamento SET Nome='" & TextBox2.Text & "' WHERE Nome='" & TextBox1.Text & "'"
+            objCommand = New OleDbCommand(strSQL, objConnection)
+            Dim Rs As OleDbDataAdapter = objCommand.ExecuteScalar
+        End If
         If (objConnection.State = ConnectionState.Open) Then
             objConnection.Close()
         End If
         TextBox1.Text = TextBox1.Text.Replace("''", "'")
         TextBox2.Text = TextBox2.Text.Replace("''", "'")
-        MsgBox("Il pagamento è stato modificato.", MsgBoxStyle.Information)
+        If libero Then
+            MsgBox("Il pagamento è stato modificato.", MsgBoxStyle.Information)
+        Else
+            MsgBox("Il pagamento è già presente.", MsgBoxStyle.Exclamation)
+        End If
         Button2.Enabled = False
 no:
         If Err.Number Then
