@@ -165,8 +165,8 @@ Public Class GestioneOfferte
                 objCmd.Parameters.AddWithValue("@ID", CInt(DataGridView1.Item(0, DataGridView1.CurrentRow.Index).Value))
                 Dim strStato As OleDb.OleDbDataReader = objCmd.ExecuteReader()
                 strStato.Read()
-                ' The catch covers only the image: if the load fails, TextBox76 keeps its earlier
-                ' value and no new image path is recorded.
+                ' The catch covers only the image: if the load fails, TextBox76 stays empty, as
+                ' clearOfferta left it, and no new image path is recorded.
                 PictureBox1.Load(strStato.Item(0).ToString)
                 TextBox76.Text = strStato.Item(0).ToString
                 strStato.Close()
@@ -209,10 +209,9 @@ Public Class GestioneOfferte
             Dim strStato As OleDb.OleDbDataReader = objCmd.ExecuteReader()
             strStato.Read()
             Try
-                ' clearOfferta does not reset TextBox76, so if this load fails the box keeps the
-                ' image path from the previous offer.
-                PictureBox1.Load(strStato.Item(21).ToString)
+                ' The stored path is kept in TextBox76 even if this load fails.
                 TextBox76.Text = strStato.Item(21).ToString
+                PictureBox1.Load(strStato.Item(21).ToString)
 
             Catch ex As Exception
                 PictureBox1.Image = PictureBox11.InitialImage
@@ -276,6 +275,8 @@ Public Class GestioneOfferte
         TextBox29.Text = ""
         TextBox28.Text = ""
         TextBox27.Text = ""
+        TextBox76.Text = ""
+        TextBox87.Text = ""
 
     End Sub
 
