@@ -225,8 +225,8 @@ Public Class GestioneOfferte
             objReader = objCommand.ExecuteReader()
             objReader.Read()
             Try
-                PictureBox1.Load(objReader(21).ToString)
                 TextBox76.Text = objReader(21).ToString
+                PictureBox1.Load(objReader(21).ToString)
             Catch ex As Exception
                 ' When loading from the list, a missing image falls back to
                 ' PictureBox11.InitialImage, not to the catalogue placeholder.
@@ -265,6 +265,8 @@ Public Class GestioneOfferte
     End Sub
     Private Sub clearOfferta()
         TextBox86.Text = ""
+        TextBox76.Text = ""
+        TextBox87.Text = ""
         TextBox6.Text = ""
         TextBox7.Text = ""
         TextBox15.Text = ""
@@ -472,15 +474,16 @@ Public Class GestioneOfferte
         OpenFileDialog1.Filter = "File (*.*)|*.*"
         OpenFileDialog1.InitialDirectory = Application.StartupPath
         OpenFileDialog1.Multiselect = False
-        OpenFileDialog1.ShowDialog()
-        TextBox76.Text = OpenFileDialog1.FileName
-        Try
-            PictureBox1.Load(TextBox76.Text)
+        If OpenFileDialog1.ShowDialog() = DialogResult.OK Then
+            TextBox76.Text = OpenFileDialog1.FileName
+            Try
+                PictureBox1.Load(TextBox76.Text)
 
 
-        Catch ex As Exception
-            PictureBox1.Image = PictureBox1.InitialImage
-        End Try
+            Catch ex As Exception
+                PictureBox1.Image = PictureBox1.InitialImage
+            End Try
+        End If
         OpenFileDialog1.Dispose()
     End Sub
 End Class
