@@ -75,7 +75,9 @@ Public Class ImmaginiCliente
             ' The image is read through a stream that is closed here rather than by
             ' Image.FromFile, so the file stays unlocked and EliminaImmagine can delete it.
             Using fs As New IO.FileStream(DataGridView1.Item(1, DataGridView1.CurrentRow.Index).Value.ToString, IO.FileMode.Open, IO.FileAccess.Read)
-                bitmap = Image.FromStream(fs)
+                Using img As Image = Image.FromStream(fs)
+                    bitmap = New Bitmap(img)
+                End Using
                 PictureBox1.Image = bitmap
                 TextBox5.Text = DataGridView1.Item(0, DataGridView1.CurrentRow.Index).Value.ToString
                 TextBox3.Text = DataGridView1.Item(2, DataGridView1.CurrentRow.Index).Value.ToString
@@ -87,9 +89,11 @@ Public Class ImmaginiCliente
             ' If the file is missing or not an image, the preview resets but the row's fields
             ' still load, so the record can still be edited or deleted.
             PictureBox1.Image = PictureBox1.InitialImage
-            TextBox5.Text = DataGridView1.Item(0, DataGridView1.CurrentRow.Index).Value.ToString
-            TextBox3.Text = DataGridView1.Item(2, DataGridView1.CurrentRow.Index).Value.ToString
-            TextBox4.Text = DataGridView1.Item(3, DataGridView1.CurrentRow.Index).Value.ToString
+            If DataGridView1.CurrentRow IsNot Nothing Then
+                TextBox5.Text = Convert.ToString(DataGridView1.Item(0, DataGridView1.CurrentRow.Index).Value)
+                TextBox3.Text = Convert.ToString(DataGridView1.Item(2, DataGridView1.CurrentRow.Index).Value)
+                TextBox4.Text = Convert.ToString(DataGridView1.Item(3, DataGridView1.CurrentRow.Index).Value)
+            End If
         End Try
         
     End Sub
@@ -160,7 +164,7 @@ Public Class ImmaginiCliente
         End If
         Dim sql As String = "Delete From ImmaginiCliente WHERE ID=?"
         Dim dbcomm As New OleDb.OleDbCommand(sql, objConnection)
-        dbcomm.Parameters.AddWithValue("@ID", TextBox5.Text)
+        dbcomm.Parameters.AddWithValue("@ID", DataGridView1.Item(0, DataGridView1.CurrentRow.Index).Value.ToString)
         Dim dbdata As OleDb.OleDbDataAdapter
         dbdata = dbcomm.ExecuteScalar
         If objConnection.State = ConnectionState.Closed Then
@@ -186,9 +190,8 @@ Public Class ImmaginiCliente
         CaricaLista()
     End Sub
     Private Sub InserisciImmagine()
-        ' A cancelled first pick leaves the designer's initial FileName, which has no extension,
-        ' so the test below rejects it.
-        OpenFileDialog1.ShowDialog()
+        ' A cancelled pick ends the routine without inserting anything.
+        If OpenFileDialog1.ShowDialog() <> DialogResult.OK Then Exit Sub
         Dim fileName As String = OpenFileDialog1.FileName
         ' "Foto.JPG" becomes "jpg". Only bmp, jpg, png and tiff pass, so "jpeg" and "tif" are
         ' rejected.
