@@ -247,6 +247,7 @@ Public Class Import2WIN
     End Sub
     Private Sub DataGridView1_CellClick(sender As Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView1.CellClick
 
+        If Me.DataGridView1.CurrentRow Is Nothing Then Exit Sub
         EvidenziaLinea()
         ' TextBox3 holds the selected row index. Import, report and screening all treat an empty
         ' value as no selection.
@@ -281,7 +282,9 @@ Public Class Import2WIN
         TextBox5.Text = ""
         PictureBox2.Image = ArcImg.PictureBoxNoFoto.Image
         Label1.Text = ""
-        MsgBox("Aggiornamento effettuato.", MsgBoxStyle.Information)
+        If CheckBox1.Checked AndAlso IO.Directory.Exists(TextBox2.Text) Then
+            MsgBox("Aggiornamento effettuato.", MsgBoxStyle.Information)
+        End If
 
     End Sub
     ''' <summary>
@@ -810,9 +813,12 @@ Public Class Import2WIN
                 MsgBox("Errore! Verificare il percorso della scheda SD.", MsgBoxStyle.Critical)
             End Try
         Else
-            ' RiempiLista scans TextBox2, so this works only after a successful automatic
-            ' detection has filled it.
-            RiempiLista()
+            ' RiempiLista scans TextBox2, so automatic detection runs first to fill it.
+            If Cerca2WinUSB() Then
+                RiempiLista()
+            Else
+                MsgBox("2WIN non collegata!", MsgBoxStyle.Critical)
+            End If
         End If
         TextBox3.Text = ""
         TextBox4.Text = ""
@@ -825,7 +831,9 @@ Public Class Import2WIN
             Try
                 ' Any load error shows the placeholder picture and leaves Label1 as it was.
                 Using fs As FileStream = New FileStream(TextBox5.Text & TextBox4.Text & TextBox4.Text & ".jpg", FileMode.Open, FileAccess.Read)
-                    imageFromFile = Image.FromStream(fs)
+                    Using tmpImg As Image = Image.FromStream(fs)
+                        imageFromFile = New Bitmap(tmpImg)
+                    End Using
                     PictureBox2.Image = imageFromFile
                     Label1.Text = ""
                     fs.Close()
