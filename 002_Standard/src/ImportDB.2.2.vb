@@ -33,6 +33,8 @@ Partial Public Class ImportDB
         GoTo uscita
 TrattaErrore:
         If Err.Number <> 0 Then
+            If Not xDR Is Nothing AndAlso Not xDR.IsClosed Then xDR.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             ' Day, month, hour and minute are not zero-padded, so 9:07 is logged as 9:7. Err.Erl
             ' stays 0 because no source lines carry line numbers.
