@@ -346,8 +346,7 @@ Partial Public Class ImportDB
     ''' <summary>
     ''' Creates the tax receipt tables. Only RicevuteFiscali is checked. The three companion tables
     ''' are created without their own check, in this order. If one of them already exists, its
-    ''' CREATE throws out of the Catch, the tables after it are not created and the connection stays
-    ''' open.
+    ''' CREATE throws out of the Catch and the tables after it are not created.
     ''' </summary>
     Private Sub i2TabRicFisc()
         Dim ConnectionString As String = "Data Source=" & Principale.TextBoxiIndirizzo.Text & ";Database=" & Principale.TextBoxiDatabase.Text & ";User=" & Principale.TextBoxiUser.Text & ";Password=" & Principale.TextBoxiPassword.Text & ";Connect Timeout=30;"
@@ -413,6 +412,8 @@ Partial Public Class ImportDB
             If ConnessioneM.State = ConnectionState.Open Then
                 ConnessioneM.Close()
             End If
+        Finally
+            ConnessioneM.Dispose()
         End Try
     End Sub
     ''' <summary>
@@ -482,6 +483,8 @@ Partial Public Class ImportDB
             If ConnessioneM.State = ConnectionState.Open Then
                 ConnessioneM.Close()
             End If
+        Finally
+            ConnessioneM.Dispose()
         End Try
     End Sub
     ''' <summary>
