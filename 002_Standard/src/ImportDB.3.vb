@@ -63,7 +63,7 @@ Partial Public Class ImportDB
             Principale.ToolStripMenuItem51.Enabled = False
             Principale.ToolStripMenuItem52.Enabled = False
             Principale.ElencoUtentiToolStripMenuItem.Enabled = False
-            Sql = "SELECT Nome FROM Utente"
+            Sql = "SELECT Nome FROM Utente WHERE Attivo='SI'"
             objComm2 = New OleDbCommand(Sql, objConnection)
             objOleDR2 = objComm2.ExecuteReader
             objOleDR2.Read()
@@ -93,7 +93,8 @@ Partial Public Class ImportDB
             objComm4 = New OleDbCommand(Sql, objConnection)
             objOleRel3 = objComm4.ExecuteScalar
             ' This returns before the close at the end of the method, so in this branch
-            ' objConnection stays open.
+            ' objConnection is closed here first.
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             Exit Sub
         End If
 
@@ -191,9 +192,9 @@ Err_:
                 If (rigaletta.Contains("INSERT INTO ") Or rigaletta.Contains("INSERT INTO ")) And Not rigaletta.Contains("`Comuni`") Then
                     Tempo = Tempo + rigaletta
                     ' Continuation lines are joined with no separator until one contains ";". A
-                    ' dump that ends before that ";" makes ReadLine return Nothing, and the next
-                    ' Contains call throws.
-                    While Not rigaletta.Contains(";")
+                    ' dump that ends before that ";" makes ReadLine return Nothing, which ends
+                    ' the loop.
+                    While rigaletta IsNot Nothing AndAlso Not rigaletta.Contains(";")
                         rigaletta = objReader.ReadLine()
                         Tempo = Tempo + rigaletta
 
@@ -220,6 +221,7 @@ Err_:
                 Tempo = ""
                 rigaletta = objReader.ReadLine()
             Loop
+            objReader.Close()
 
         Else
             MsgBox("File non trovato!", MsgBoxStyle.Critical)
@@ -242,9 +244,11 @@ Err_:
         ' `Operazioni` is in this list too, so its rows come only from the dump being imported.
         CommLista2 = "DROP TABLE `AggiornamentiV`, `Allarme`, `Anagrafica`, `ARTIVA`, `ClienteDDT`, `ClienteFattura`, `ClienteFatturaR`, `ClienteOrdinazione`, `ClientePreventivo`, `ClienteRicevutaFiscale`, `Comuni`, `ContattiFornitori`, `ContenutoDDT`, `ContenutoFattura`, `ContenutoFatturaR`, `ContenutoOrdinazione`, `ContenutoPreventivo`, `ContenutoRicevutaFiscale`, `DatiDDT`, `DatiFatture`, `DatiHardware`, `DatiMail`, `DatiOrdinazione`, `DatiPreventivi`, `DatiSoftware`, `DDT`, `DettaglioLenteDX`, `DettaglioLenteSX`, `DettaglioMontatura`, `Dipendenti`, `Fatture`, `FattureR`, `Fornitori`, `TORVALIOOpzioni`, `IntestazioneDDT`, `IntestazioneFattura`, `IntestazioneFatturaR`, `IntestazioneOrdinazione`, `IntestazionePreventivi`, `IntestazioneRicevutaFiscale`, `IvaFatture`, `IvaFattureR`, `IvaOrdinazioni`, `IvaPreventivi`, `IvaRicFisc`, `LentineScheda`, `LentiOcchialiDX`, `LentiOcchialiSX`, `Listini`, `ListiniV`, `Magazzino`, `Materiale`, `Merce`, `Misura`, `Montature`, `Movimenti`, `Occhiali`, `Operazioni`, `OpzioniIva`, `Ordinazioni`, `Pagamento`, `PermessoListini`, `Preventivi`, `Privacy`, `Rappresentanti`, `ReteOnLine`, `RicevuteFiscali`, `Scadenzario`, `Scheda21Punti`, `ScontiFornitori`, `SetPointFidelity`, `SMTP`, `StatCli`, `TABAGG`, `TabCodaCaricoCodBar`, `TabCodaStampaCodBar`, `Table01`, `Table02`, `Table03`, `Table03RF`, `Table04`, `Table05`, `Table06`, `Table07`, `Table08`, `Table09`, `Table10`, `Table11`, `Table12`, `Table13`, `Table14`, `Table15`, `Table16`, `Table17`, `Table18`, `Table19`, `Table20`, `TABNumeroV`, `TabPrivacy`, `TessereFidelity`, `Utente`, `Utente2`, `Visite`;"
         mCommPur = New MySqlCommand(CommLista2, mConnection)
-        mMyAdapterPur = mCommPur.ExecuteScalar
-
-        If mConnection.State = ConnectionState.Open Then mConnection.Close()
+        Try
+            mMyAdapterPur = mCommPur.ExecuteScalar
+        Finally
+            If mConnection.State = ConnectionState.Open Then mConnection.Close()
+        End Try
 
 
     End Sub
