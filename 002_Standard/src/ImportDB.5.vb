@@ -14,19 +14,21 @@ Partial Public Class ImportDB
 
     ''' <summary>
     ''' Adds NomeMerce to Fornitori when the probe query below fails. The probe only proves the
-    ''' column exists, and its count is never compared. Any error from the probe sends control to
-    ''' the ALTER, including a failed Open.
+    ''' column exists, and its count is never compared. Only an unknown-column error from the probe
+    ''' sends control to the ALTER; any other error leaves the Sub.
     ''' </summary>
     Private Sub i2TabFornitori()
 
-        ' The connection string is built by joining the main screen's fields, so a value
-        ' containing ';' starts a new key. Connect Timeout=30 lets Open wait up to 30 seconds
+        ' The connection string is built from the main screen's fields through a builder, which
+        ' quotes each value. Connect Timeout=30 lets Open wait up to 30 seconds
         ' before throwing.
-        Dim cn As New MySqlConnection("Data Source=" + Principale.TextBoxiIndirizzo.Text + _
-                                      ";Database=" + Principale.TextBoxiDatabase.Text + _
-                                      ";User=" + Principale.TextBoxiUser.Text + _
-                                      ";Password=" + Principale.TextBoxiPassword.Text + _
-                                      ";Connect Timeout=30;")
+        Dim csb As New MySqlConnectionStringBuilder()
+        csb.Server = Principale.TextBoxiIndirizzo.Text
+        csb.Database = Principale.TextBoxiDatabase.Text
+        csb.UserID = Principale.TextBoxiUser.Text
+        csb.Password = Principale.TextBoxiPassword.Text
+        csb.ConnectionTimeout = 30
+        Dim cn As New MySqlConnection(csb.ConnectionString)
         Dim sSQL As String
         Dim Cmd As MySqlCommand
         Dim dRead As MySqlDataReader
@@ -53,6 +55,10 @@ Partial Public Class ImportDB
             End If
 
         Catch ex As Exception
+            Dim mex As MySqlException = TryCast(ex, MySqlException)
+            If mex Is Nothing OrElse mex.Number <> 1054 Then
+                Return
+            End If
             ' When the probe failed after Open, the connection is still open here. This check
             ' stops Open from being called on an open MySqlConnection, which would throw.
             If cn.State = ConnectionState.Closed Then
@@ -67,6 +73,8 @@ Partial Public Class ImportDB
             If cn.State = ConnectionState.Open Then
                 cn.Close()
             End If
+        Finally
+            cn.Dispose()
         End Try
 
     End Sub
