@@ -126,29 +126,34 @@ Partial Public Class ImportDB
         Dim result As Object
         U = "OLD" & (DateTime.Today.Year).ToString & (DateTime.Today.Month).ToString & (DateTime.Today.Day).ToString & (DateTime.Now.Hour).ToString & (DateTime.Now.Minute).ToString & (DateTime.Now.Second).ToString
         Try
-            ' Pics sits beside the database file. Its folder is found by stripping "\Database.mdb"
-            ' from the configured path.
-            If System.IO.Directory.Exists(Principale.TextBox5.Text.Replace("\Database.mdb", "") & "\Pics") Then
-                ' The existing folder is renamed to Pics<stamp> before copying, so the copy lands
-                ' in an empty target and the old images are kept. RenameDirectory takes only the
-                ' new name, not a path.
-                My.Computer.FileSystem.RenameDirectory(Principale.TextBox5.Text.Replace("\Database.mdb", "") & "\Pics", _
-                                                        "Pics" & U)
-
-            End If
             Dim ChangePath As String
-            FolderBrowserDialog1.ShowDialog()
+            If FolderBrowserDialog1.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
 
             ChangePath = FolderBrowserDialog1.SelectedPath
             ' The check is case-sensitive and matches "Pics" anywhere in the selected path. Any
             ' other folder needs explicit confirmation.
             If ChangePath.Contains("Pics") Then
+                ' Pics sits beside the database file. Its folder is found by stripping "\Database.mdb"
+                ' from the configured path.
+                If System.IO.Directory.Exists(Principale.TextBox5.Text.Replace("\Database.mdb", "") & "\Pics") Then
+                    ' The existing folder is renamed to Pics<stamp> before copying, so the copy lands
+                    ' in an empty target and the old images are kept. RenameDirectory takes only the
+                    ' new name, not a path.
+                    My.Computer.FileSystem.RenameDirectory(Principale.TextBox5.Text.Replace("\Database.mdb", "") & "\Pics", _
+                                                            "Pics" & U)
+                End If
                 My.Computer.FileSystem.CopyDirectory(ChangePath, _
                                                                     Principale.TextBox5.Text.Replace("\Database.mdb", "") & "\Pics", True)
             Else
                 If MsgBox("Attenzione! La cartella selezionata potrebbe non essere corretta. Comtinuare ugualmente?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
+                    If System.IO.Directory.Exists(Principale.TextBox5.Text.Replace("\Database.mdb", "") & "\Pics") Then
+                        My.Computer.FileSystem.RenameDirectory(Principale.TextBox5.Text.Replace("\Database.mdb", "") & "\Pics", _
+                                                                "Pics" & U)
+                    End If
                     My.Computer.FileSystem.CopyDirectory(ChangePath, _
                                                                     Principale.TextBox5.Text.Replace("\Database.mdb", "") & "\Pics", True)
+                Else
+                    Exit Sub
                 End If
             End If
             MsgBox("Importazione delle immagini completata.", MsgBoxStyle.Information)
@@ -171,6 +176,10 @@ Partial Public Class ImportDB
             End If
         Catch ex As Exception
             MsgBox("Imp ERROR: " & ex.ToString)
+        Finally
+            If (objConnection.State = ConnectionState.Open) Then
+                objConnection.Close()
+            End If
         End Try
     End Sub
 
@@ -197,9 +206,9 @@ Partial Public Class ImportDB
                         ' Replacing "atabase" matches both "Database" and "database", so
                         ' Database.mdb becomes Database<stamp>Import.mdb next to it. The stamp
                         ' fields are not zero-padded, so hour 9, minute 5, second 3 gives "953"
-                        ' and the length varies. Every occurrence in the full path is replaced,
-                        ' including folder names.
-                        System.IO.File.Copy(Principale.TextBox5.Text, Principale.TextBox5.Text.Replace("atabase", "atabase" & DateTime.Today.Year & DateTime.Today.Month & DateTime.Today.Day & DateTime.Now.Hour & DateTime.Now.Minute & DateTime.Now.Second & "Import"), True)
+                        ' and the length varies. Only the file name is changed; folder names
+                        ' are kept.
+                        System.IO.File.Copy(Principale.TextBox5.Text, System.IO.Path.Combine(System.IO.Path.GetDirectoryName(Principale.TextBox5.Text), System.IO.Path.GetFileName(Principale.TextBox5.Text).Replace("atabase", "atabase" & DateTime.Today.Year & DateTime.Today.Month & DateTime.Today.Day & DateTime.Now.Hour & DateTime.Now.Minute & DateTime.Now.Second & "Import")), True)
                     End If
 
                     ' Overwrites the live database with the chosen file. The dated copy above must
@@ -256,6 +265,9 @@ ImportErr:
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             System.IO.File.AppendAllText(Application.StartupPath & "\Error.log", Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
             On Error GoTo 0
+        End If
+        If (objConnection.State = ConnectionState.Open) Then
+            objConnection.Close()
         End If
         Exit Sub
     End Sub
