@@ -50,22 +50,23 @@ Partial Public Class ImportDB
         Try
             ' The folder is TextBox5 with "\Database.mdb" removed. If the path has other casing,
             ' nothing is removed and "\Pics" is appended to the file path itself.
+            If FolderBrowserDialog1.ShowDialog() <> DialogResult.OK Then
+                Exit Sub
+            End If
+            newpath = FolderBrowserDialog1.SelectedPath
+            ' This is a case-sensitive substring test on the whole path. "C:\Backup\Pics" passes,
+            ' while "C:\Backup\pics" asks for confirmation.
+            If Not newpath.Contains("Pics") Then
+                If MsgBox("Attenzione! La cartella selezionata potrebbe non essere corretta. Comtinuare ugualmente?", MsgBoxStyle.YesNo) <> MsgBoxResult.Yes Then
+                    Exit Sub
+                End If
+            End If
             If System.IO.Directory.Exists(Principale.TextBox5.Text.Replace("\Database.mdb", "") & "\Pics") Then
                 ' The current folder is renamed before the copy so it survives as PicsOLD..., and
                 ' the copy then writes into a fresh Pics.
                 My.Computer.FileSystem.RenameDirectory(Principale.TextBox5.Text.Replace("\Database.mdb", "") & "\Pics", "Pics" & Data)
             End If
-            FolderBrowserDialog1.ShowDialog()
-            newpath = FolderBrowserDialog1.SelectedPath
-            ' This is a case-sensitive substring test on the whole path. "C:\Backup\Pics" passes,
-            ' while "C:\Backup\pics" asks for confirmation.
-            If newpath.Contains("Pics") Then
-                My.Computer.FileSystem.CopyDirectory(newpath, Principale.TextBox5.Text.Replace("\Database.mdb", "") & "\Pics", True)
-            Else
-                If MsgBox("Attenzione! La cartella selezionata potrebbe non essere corretta. Comtinuare ugualmente?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
-                    My.Computer.FileSystem.CopyDirectory(newpath, Principale.TextBox5.Text.Replace("\Database.mdb", "") & "\Pics", True)
-                End If
-            End If
+            My.Computer.FileSystem.CopyDirectory(newpath, Principale.TextBox5.Text.Replace("\Database.mdb", "") & "\Pics", True)
             MsgBox("Importazione delle immagini completata.", MsgBoxStyle.Information)
             If objConnection.State = ConnectionState.Closed Then
                 objConnection.Open()
@@ -104,9 +105,9 @@ Partial Public Class ImportDB
                 If OpenFileDialog1.FileName <> Principale.TextBox5.Text Then
                     If System.IO.File.Exists(Principale.TextBox5.Text) Then
                         ' The current file is copied first so the overwrite below can be undone.
-                        ' Every "atabase" in the full path gets the timestamp, folder names
-                        ' included, so "…\Database.mdb" becomes "…\Database<stamp>Import.mdb".
-                        System.IO.File.Copy(Principale.TextBox5.Text, Principale.TextBox5.Text.Replace("atabase", "atabase" & Date.Today.Year & Date.Today.Month & Date.Today.Day & Date.Now.Hour & Date.Now.Minute & Date.Now.Second & "Import"), True)
+                        ' Every "atabase" in the file name gets the timestamp, folder names
+                        ' excluded, so "…\Database.mdb" becomes "…\Database<stamp>Import.mdb".
+                        System.IO.File.Copy(Principale.TextBox5.Text, System.IO.Path.Combine(System.IO.Path.GetDirectoryName(Principale.TextBox5.Text), System.IO.Path.GetFileName(Principale.TextBox5.Text).Replace("atabase", "atabase" & Date.Today.Year & Date.Today.Month & Date.Today.Day & Date.Now.Hour & Date.Now.Minute & Date.Now.Second & "Import")), True)
                     End If
                     System.IO.File.Copy(OpenFileDialog1.FileName, Principale.TextBox5.Text, True)
                     MsgBox("I dati sono stati importati.", MsgBoxStyle.Information)
@@ -183,7 +184,7 @@ err_Renamed:
             objConnection.Open()
         End If
         ' This reads the newest logged Data. With an empty Operazioni, Read finds no row,
-        ' reader(0) raises, and the handler logs it.
+        ' reader(0) raises, and the handler closes the connection and logs it.
         Dim Sql As String = "SELECT Data,ID FROM Operazioni ORDER BY Data DESC"
         Dim Comand As New OleDbCommand(Sql, objConnection)
         Dim reader As OleDbDataReader = Comand.ExecuteReader
@@ -200,6 +201,7 @@ err_Renamed:
         End If
 err_Renamed:
         If Err.Number Then
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Str$(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf & _
             "Contattare il Fornitore del Software per segnalare l'errore.")
             System.IO.File.AppendAllText(Application.StartupPath & "\" & "Error.log", _
