@@ -107,6 +107,8 @@ L0:
             Dim Testo As String() = New String() {Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbNewLine}
             File.AppendAllText(pathW, Testo(0))
         End If
+        If Reader IsNot Nothing AndAlso Not Reader.IsClosed Then Reader.Close()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
     End Sub
 
     Private Sub Button7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button7.Click
@@ -128,6 +130,7 @@ L0:
             NumPagine = Int(1 + (DataGridView1.Rows.Count / 20 - 0.01))
         End If
 
+        If PrintPreviewDialog1 IsNot Nothing Then PrintPreviewDialog1.Dispose()
         PrintPreviewDialog1 = New PrintPreviewDialog
         PrintPreviewDialog1.Document = PrintDocument1
         ' With Principale.TextBox8 empty, the printer settings are left as they are.
