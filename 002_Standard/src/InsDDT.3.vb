@@ -46,7 +46,9 @@ Partial Public Class InsDDT
         ' steps of 25.
         If System.IO.File.Exists(xalpath) = True Then
 
-            e.Graphics.DrawImage(Image.FromFile(xalpath), 40, 10, 200, 100) ' logo
+            Dim logo As Image = Image.FromFile(xalpath)
+            e.Graphics.DrawImage(logo, 40, 10, 200, 100) ' logo
+            logo.Dispose()
             Dim intestazione As String = DDT.Item(1).ToString()
             e.Graphics.DrawString(intestazione, fontPiccolo, Brushes.Black, 40, 111)
             intestazione = DDT.Item(2).ToString() + "   N° " + DDT.Item(3).ToString()
@@ -393,12 +395,26 @@ Handler:
 
         If Err.Number <> 0 Then
 
+            STARTC = 0
+            ENDC = 0
+            NumPagParziale = 1
+            NumeroRighe = DataGridView1.Rows.Count
+            NumPagine = Int(1 + (DataGridView1.Rows.Count / 20 - 0.01))
+            RIGHEfatte = 0
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbNewLine & "Contattare il Fornitori del Software per segnalare l'errore.")
             ' Each error is appended as one line to Error.log in the application folder. The file
             ' is created on first use.
             System.IO.File.AppendAllText(Application.StartupPath & "\Error.log",
             Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description + vbCrLf)
         End If
+        If DDT IsNot Nothing AndAlso Not DDT.IsClosed Then DDT.Close()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
+        font2.Dispose()
+        fontTesto.Dispose()
+        fontGrass.Dispose()
+        fontGrassPagoPA.Dispose()
+        fontIntestazione.Dispose()
+        fontPiccolo.Dispose()
 
     End Sub
 
