@@ -60,6 +60,7 @@ Partial Public Class InsFattura
         ' The connection is closed before the lines are added, because inseriscirigaLenteDX opens
         ' and closes it on its own.
         If objConnection.State = ConnectionState.Open Then objConnection.Close()
+        Dim righe As Integer
         ' Each ticked box adds one line, in a fixed order: frame, right lens, left lens, right and
         ' left contact lens, solution, prescription. Totals and decimals are recomputed after
         ' every line.
@@ -69,8 +70,10 @@ Partial Public Class InsFattura
             Else
                 Button6.Enabled = False
             End If
+            righe = DataGridView1.Rows.Count
             inseriscirigaMontatura()
-            aggiornatotali()
+            ' A line that could not be built adds no row, and so no totals.
+            If DataGridView1.Rows.Count > righe Then aggiornatotali()
             sistemadecimali()
             Button10.Visible = False
         End If
@@ -80,8 +83,9 @@ Partial Public Class InsFattura
             Else
                 Button6.Enabled = False
             End If
+            righe = DataGridView1.Rows.Count
             inseriscirigaLenteDX()
-            aggiornatotali()
+            If DataGridView1.Rows.Count > righe Then aggiornatotali()
             sistemadecimali()
             Button10.Visible = False
         End If
@@ -91,8 +95,9 @@ Partial Public Class InsFattura
             Else
                 Button6.Enabled = False
             End If
+            righe = DataGridView1.Rows.Count
             inseriscirigaLenteSX()
-            aggiornatotali()
+            If DataGridView1.Rows.Count > righe Then aggiornatotali()
             sistemadecimali()
             Button10.Visible = False
         End If
@@ -102,8 +107,9 @@ Partial Public Class InsFattura
             Else
                 Button6.Enabled = False
             End If
+            righe = DataGridView1.Rows.Count
             inseriscirigaLACDX()
-            aggiornatotali()
+            If DataGridView1.Rows.Count > righe Then aggiornatotali()
             sistemadecimali()
             Button10.Visible = False
         End If
@@ -113,8 +119,9 @@ Partial Public Class InsFattura
             Else
                 Button6.Enabled = False
             End If
+            righe = DataGridView1.Rows.Count
             inseriscirigaLACSX()
-            aggiornatotali()
+            If DataGridView1.Rows.Count > righe Then aggiornatotali()
             sistemadecimali()
             Button10.Visible = False
         End If
@@ -124,8 +131,9 @@ Partial Public Class InsFattura
             Else
                 Button6.Enabled = False
             End If
+            righe = DataGridView1.Rows.Count
             inseriscirigaLiquido()
-            aggiornatotali()
+            If DataGridView1.Rows.Count > righe Then aggiornatotali()
             sistemadecimali()
             Button10.Visible = False
         End If
@@ -135,8 +143,9 @@ Partial Public Class InsFattura
             Else
                 Button6.Enabled = False
             End If
+            righe = DataGridView1.Rows.Count
             inseriscirigaPrescrizione()
-            aggiornatotali()
+            If DataGridView1.Rows.Count > righe Then aggiornatotali()
             sistemadecimali()
             Button10.Visible = False
         End If
@@ -148,6 +157,8 @@ Partial Public Class InsFattura
 ' in the normal case.
 errHandler:
         If Err.Number <> 0 Then
+            If objReader IsNot Nothing AndAlso Not objReader.IsClosed Then objReader.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             ' Each error adds one line to Error.log in the startup folder, and the file is created
             ' if it is missing. Numbers are not zero-padded, so 9:05 is written as 9:5.
@@ -160,7 +171,6 @@ errHandler:
         On Error GoTo errHandler
         ' Every write below targets Rows.Count - 1. This assumes the row just added is the last
         ' one, so the grid must not show a new-row placeholder after it.
-        DataGridView1.Rows.Add(1)
 
         Dim AltroPrezzo As Double
         Dim AltroPrezzo1 As Double
@@ -174,6 +184,7 @@ errHandler:
         ' 0.13, not to the even digit.
         AltroPrezzo1 = Math.Round(AltroPrezzo, 2, MidpointRounding.AwayFromZero)
         AltroPrezzo2 = Math.Round(AltroPrezzo, 3, MidpointRounding.AwayFromZero)
+        DataGridView1.Rows.Add(1)
         Dim Descr As String = ""
         If SchedaCliente.TextBox11.Text <> "" Then
             Descr = "Fornitore " & SchedaCliente.TextBox11.Text
@@ -216,7 +227,6 @@ errHandler:
     End Sub
     Private Sub inseriscirigaLenteDX()
         On Error GoTo errHandler
-        DataGridView1.Rows.Add(1)
 
         Dim AltroPrezzo As Double
         Dim AltroPrezzo1 As Double
@@ -277,6 +287,7 @@ errHandler:
         End If
         ' The connection is closed before the grid is filled, so no query can use it below.
         If objConnection.State = ConnectionState.Open Then objConnection.Close()
+        DataGridView1.Rows.Add(1)
         DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(0).Value = "n°"
         DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(1).Value = SchedaCliente.TextBox78.Text
         DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(2).Value = ""
