@@ -13,8 +13,9 @@ Partial Public Class InsFattura
     Private Sub inseriscirigaLenteSX()
         On Error GoTo Err_carica
         ' The row is added first, and every later write goes to the last row. If a later step
-        ' fails, the row stays in the grid with only the cells set so far.
-        DataGridView1.Rows.Add(1)
+        ' fails, the error handler removes the row again.
+        Dim indiceRiga As Integer = -1
+        indiceRiga = DataGridView1.Rows.Add(1)
         Dim ImportoSconto As Double
         Dim PrezzoBase As Double
         Dim PrezzoBase2 As Double
@@ -124,6 +125,7 @@ Partial Public Class InsFattura
 ' A successful run also reaches this label, so only a non-zero Err.Number is treated as a failure.
 Err_carica:
         If Err.Number <> 0 Then
+            If indiceRiga >= 0 AndAlso indiceRiga < DataGridView1.Rows.Count Then DataGridView1.Rows.RemoveAt(indiceRiga)
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbNewLine & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim errorpath As String = Application.StartupPath & "\Error.log"
             ' AppendAllText creates Error.log beside the executable if it is missing. Day, month,
@@ -141,7 +143,6 @@ Err_carica:
     ''' </summary>
     Private Sub inseriscirigaLACDX()
         On Error GoTo Err_carica
-        DataGridView1.Rows.Add(1)
         Dim ImportoSconto As Double
         Dim PrezzoBase As Double
         Dim PrezzoBase2 As Double
@@ -152,6 +153,7 @@ Err_carica:
         ImportoSconto = System.Math.Round((dblIVA2), 2, MidpointRounding.AwayFromZero)
         PrezzoBase = System.Math.Round((dblIVA2), 2, MidpointRounding.AwayFromZero)
         PrezzoBase2 = System.Math.Round((dblIVA2), 3, MidpointRounding.AwayFromZero)
+        DataGridView1.Rows.Add(1)
         DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(0).Value = "n°"
         DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(1).Value = SchedaCliente.TextBox81.Text
         DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(2).Value = ""
@@ -177,7 +179,6 @@ Err_carica:
     ''' </summary>
     Private Sub inseriscirigaLACSX()
         On Error GoTo Err_carica
-        DataGridView1.Rows.Add(1)
         Dim ImportoSconto As Double
         Dim PrezzoBase As Double
         Dim PrezzoBase2 As Double
@@ -188,6 +189,7 @@ Err_carica:
         ImportoSconto = System.Math.Round((dblIVA2), 2, MidpointRounding.AwayFromZero)
         PrezzoBase = System.Math.Round((dblIVA2), 2, MidpointRounding.AwayFromZero)
         PrezzoBase2 = System.Math.Round((dblIVA2), 3, MidpointRounding.AwayFromZero)
+        DataGridView1.Rows.Add(1)
         DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(0).Value = "n°"
         DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(1).Value = SchedaCliente.TextBox82.Text
         DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(2).Value = ""
@@ -215,7 +217,6 @@ Err_carica:
     ''' </summary>
     Private Sub inseriscirigaLiquido()
         On Error GoTo Err_carica
-        DataGridView1.Rows.Add(1)
         Dim ImportoSconto As Double
         Dim PrezzoBase As Double
         Dim PrezzoBase2 As Double
@@ -226,6 +227,7 @@ Err_carica:
         ImportoSconto = System.Math.Round((dblIVA2), 2, MidpointRounding.AwayFromZero)
         PrezzoBase = System.Math.Round((dblIVA2), 2, MidpointRounding.AwayFromZero)
         PrezzoBase2 = System.Math.Round((dblIVA2), 3, MidpointRounding.AwayFromZero)
+        DataGridView1.Rows.Add(1)
         DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(0).Value = "n°"
         DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(1).Value = SchedaCliente.TextBox83.Text
         DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(2).Value = ""
@@ -233,9 +235,8 @@ Err_carica:
         DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(4).Value = ImportoSconto
         DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(9).Value = PrezzoBase2
         DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(6).Value = SchedaCliente.ComboBox12.Text
-        ' Here ComboBox3 is set to a fixed 4, not to ComboBox12's value, while cell 6 keeps
-        ' ComboBox12's rate.
-        ComboBox3.Text = "4"
+        ' ComboBox3 follows the VAT rate of the last line added.
+        ComboBox3.Text = SchedaCliente.ComboBox12.Text
         DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value = "0,00"
         DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(5).Value = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(1).Value * DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(4).Value
         ' For example, 10.00 × 1.04 = 10.40, and × 3 gives 31.20.
