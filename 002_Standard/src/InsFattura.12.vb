@@ -3,11 +3,10 @@ Partial Public Class InsFattura
 
     Private Sub inseriscirigaPrescrizione()
 
-        ' If any conversion fails, control jumps to errred. The row added below stays in the grid,
-        ' filled only up to the failing step.
+        ' If any conversion fails, control jumps to errred. The row is added only once the price
+        ' and rate have converted.
         On Error GoTo errred
 
-        DataGridView1.Rows.Add(1)
         ' Turns the VAT-inclusive price into a net price. For example, 50 at 22% VAT gives 50 /
         ' 1.22 = 40.9836…
         Dim f1 As Double = (SchedaCliente.TextBox90.Text / (1 + (Int(SchedaCliente.ComboBox13.Text) / 100)))
@@ -15,6 +14,7 @@ Partial Public Class InsFattura
         Dim f2 As Double = Math.Round(f1, 2, MidpointRounding.AwayFromZero)
         ' Column 9 keeps three decimals (40.984) for later calculations.
         Dim f3 As Double = Math.Round(f1, 3, MidpointRounding.AwayFromZero)
+        DataGridView1.Rows.Add(1)
         ' Every write targets the last row, which is the one just added.
         DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(0).Value = "n°"
         DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(1).Value = SchedaCliente.TextBox89.Text
