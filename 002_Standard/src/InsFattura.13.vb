@@ -15,8 +15,9 @@ Partial Public Class InsFattura
         Dim ConnectionStringRemoto = "Data Source=" & Principale.TextBoxDominioFatture.Text & ";Database=" & Principale.TextBoxDataBaseFatture.Text & ";User=" & Principale.TextBoxUserFatture.Text & ";Password=" & Principale.TextBoxPassFatture.Text & ";Connect Timeout=30;"
         Dim ConOnline As New MySqlConnection(ConnectionStringRemoto)
 
-        ' Any runtime error jumps to Errore. Nothing here opens a transaction, so rows inserted
-        ' before the failing step stay in the store.
+        ' Any runtime error jumps to Errore, where the open transaction is rolled back and the
+        ' connection is closed.
+        Dim Trans As MySqlTransaction = Nothing
         On Error GoTo Errore
 
         If ConOnline.State = ConnectionState.Closed Then
@@ -63,7 +64,8 @@ Partial Public Class InsFattura
         ' Day, month and year are spliced in as bare integers taken from the parsed date.
         ' Operazione is always 'INS'.
         SQLLv = "INSERT INTO Fatture (Numero,Giorno,Mese,Anno,Pagamento,ST,SIN,SIM,ARTIVA,Numerazione,Circuito,Operazione" & campoNegozio & ",iva1,iva2,iva3,iva4) VALUES (@Numero," & GiornoFattura & "," & MeseFattura & "," & AnnoFattura & ",@Pagamento,@ST,@SIN,@SIM,@ARTIVA,@Numerazione,@Circuito,'INS'" & Valoreneg & ",@iva1,@iva2,@iva3,@iva4)"
-        Dim CmdAInsInfattu As New MySqlCommand(SQLLv, ConOnline)
+        Trans = ConOnline.BeginTransaction()
+        Dim CmdAInsInfattu As New MySqlCommand(SQLLv, ConOnline, Trans)
         CmdAInsInfattu.Parameters.AddWithValue("@Numero", TextBox1.Text)
         CmdAInsInfattu.Parameters.AddWithValue("@Pagamento", ComboBox4.Text)
         ' Decimal commas are turned into dots before values are sent, so "12,50" is sent as
@@ -84,7 +86,7 @@ Partial Public Class InsFattura
 
         SQLLv = "SELECT ID FROM Fatture WHERE Numero=@Numero AND Anno=" & AnnoFattura & " AND Numerazione=@Numerazione AND Circuito=@Circuito"
 
-        Dim CmdIdTot As New MySqlCommand(SQLLv, ConOnline)
+        Dim CmdIdTot As New MySqlCommand(SQLLv, ConOnline, Trans)
         CmdIdTot.Parameters.AddWithValue("@Numero", TextBox1.Text)
         CmdIdTot.Parameters.AddWithValue("@Numerazione", ComboBox7.Text)
         CmdIdTot.Parameters.AddWithValue("@Circuito", Principale.TextBoxCircuitoFatture.Text)
@@ -109,7 +111,7 @@ Partial Public Class InsFattura
 
         SQLLv = "INSERT INTO ClienteFattura (Fattura,RagSociale,Cognome,Nome,Via,N,CAP,Città,Piva,CF,Stato,Provincia,Intestazione,Circuito) VALUES (" & NumeroFattura & ",@RagSociale,@Cognome,@Nome,@Via,@N,@CAP,@Citta,@Piva,@CF,@Stato,@Provincia,'" & Vaelo & "',@Circuito)"
 
-        Dim CmdACliFat As New MySqlCommand(SQLLv, ConOnline)
+        Dim CmdACliFat As New MySqlCommand(SQLLv, ConOnline, Trans)
         CmdACliFat.Parameters.AddWithValue("@RagSociale", TextBox20.Text)
         CmdACliFat.Parameters.AddWithValue("@Cognome", TextBox19.Text)
         CmdACliFat.Parameters.AddWithValue("@Nome", TextBox21.Text)
@@ -143,7 +145,7 @@ Partial Public Class InsFattura
 
             SQLLv = "INSERT INTO ContenutoFattura (Fattura,Descrizione,Un,Quantità,PrezzoUni,AliquotaIVA,Sconto,CODICE,Circuito,Prez3) VALUES (" & NumeroFattura & ",@Descrizione,@Un,@Quantita,@PrezzoUni,@AliquotaIVA,@Sconto,@Codice,@Circuito,@Prez3)"
 
-            Dim CmdAInsConFat2 As New MySqlCommand(SQLLv, ConOnline)
+            Dim CmdAInsConFat2 As New MySqlCommand(SQLLv, ConOnline, Trans)
             ' Parameters are filled by cell index, and the local names do not match the columns
             ' they fill. Descrizione gets cell 3, Un cell 0, Quantita cell 1, PrezzoUni cell 4,
             ' Sconto cell 7, Codice cell 2 and Prez3 cell 9.
@@ -163,7 +165,7 @@ Partial Public Class InsFattura
         Next
 
         SQLLv = "SELECT max(ID) FROM Fatture WHERE Circuito=@Circuito"
-        Dim CmdIdTot3 As New MySqlCommand(SQLLv, ConOnline)
+        Dim CmdIdTot3 As New MySqlCommand(SQLLv, ConOnline, Trans)
         CmdIdTot3.Parameters.AddWithValue("@Circuito", Principale.TextBoxCircuitoFatture.Text)
         Dim ReadIdTot3 As MySqlDataReader
         ReadIdTot3 = CmdIdTot3.ExecuteReader()
@@ -177,7 +179,7 @@ Partial Public Class InsFattura
 
         SQLLv = "INSERT INTO Table01 (CampoA1,CampoA2,Circuito) VALUES (@CampoA1,@CampoA2,@Circuito)"
 
-        Dim CmdAInsertTableA As New MySqlCommand(SQLLv, ConOnline)
+        Dim CmdAInsertTableA As New MySqlCommand(SQLLv, ConOnline, Trans)
         CmdAInsertTableA.Parameters.AddWithValue("@CampoA1", IDREMOTO.ToString)
         CmdAInsertTableA.Parameters.AddWithValue("@CampoA2", AppoggioTableA2)
         CmdAInsertTableA.Parameters.AddWithValue("@Circuito", Principale.TextBoxCircuitoFatture.Text)
@@ -199,7 +201,7 @@ Partial Public Class InsFattura
 
             SQLLv = "INSERT INTO Table03 (Codice,CampoA1,Note1,Circuito) VALUES (@Codice,@CampoA1,@Note1,@Circuito)"
 
-            Dim CmdAInsTab3 As New MySqlCommand(SQLLv, ConOnline)
+            Dim CmdAInsTab3 As New MySqlCommand(SQLLv, ConOnline, Trans)
             CmdAInsTab3.Parameters.AddWithValue("@Codice", IDREMOTO.ToString)
             CmdAInsTab3.Parameters.AddWithValue("@CampoA1", AppoggioCodTableA1)
             CmdAInsTab3.Parameters.AddWithValue("@Note1", AnimaleL)
@@ -209,7 +211,7 @@ Partial Public Class InsFattura
 
             SQLLv = "SELECT ID FROM Table03 WHERE Codice=@Codice AND Circuito=@Circuito"
 
-            Dim CmdAInsTab4 As New MySqlCommand(SQLLv, ConOnline)
+            Dim CmdAInsTab4 As New MySqlCommand(SQLLv, ConOnline, Trans)
             CmdAInsTab4.Parameters.AddWithValue("@Codice", IDREMOTO.ToString)
             CmdAInsTab4.Parameters.AddWithValue("@Circuito", Principale.TextBoxCircuitoFatture.Text)
             Dim Data04 As MySqlDataReader
@@ -222,7 +224,7 @@ Partial Public Class InsFattura
             ' The ARTIVA value written by the first header insert is replaced here by the ID of
             ' the Table03 row.
             SQLLv = "UPDATE Fatture SET ARTIVA=@ARTIVA WHERE ID=" & IDREMOTO & " AND Circuito=@Circuito"
-            Dim CmdAInsTab6 As New MySqlCommand(SQLLv, ConOnline)
+            Dim CmdAInsTab6 As New MySqlCommand(SQLLv, ConOnline, Trans)
             CmdAInsTab6.Parameters.AddWithValue("@ARTIVA", IDTabella.ToString)
             CmdAInsTab6.Parameters.AddWithValue("@Circuito", Principale.TextBoxCircuitoFatture.Text)
             Dim ReadInsTab6 As MySqlDataAdapter
@@ -230,6 +232,7 @@ Partial Public Class InsFattura
 
             'fine tabella03
         End If
+        Trans.Commit()
         If ConOnline.State = ConnectionState.Open Then
             ConOnline.Close()
         End If
@@ -242,6 +245,12 @@ Errore:  'Codice alternativo, eseguito in caso di errore.
         If Err.Number Then
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             System.IO.File.AppendAllText(Application.StartupPath & "\Error.log", Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
+        End If
+        On Error GoTo -1
+        On Error Resume Next
+        If ConOnline.State = ConnectionState.Open Then
+            If Trans IsNot Nothing Then Trans.Rollback()
+            ConOnline.Close()
         End If
     End Sub
 
@@ -292,6 +301,8 @@ Errore:  'Codice alternativo, eseguito in caso di errore.
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             System.IO.File.AppendAllText(Application.StartupPath & "\Error.log", Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
 
+        Finally
+            ConOnline.Close()
         End Try
 
     End Sub
@@ -369,12 +380,12 @@ Errore:  'Codice alternativo, eseguito in caso di errore.
 
         Dim VAval3 As Object
 
-        ' A single comma in the text means a decimal part is already present. Otherwise ",00" is
-        ' appended.
-        If UBound(Split(APPOGGIO, ",")) = 1 Then
+        ' A single decimal separator in the text means a decimal part is already present.
+        ' Otherwise the separator and "00" are appended.
+        If UBound(Split(APPOGGIO, System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator)) = 1 Then
             VAval3 = ""
         Else
-            VAval3 = ",00"
+            VAval3 = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator & "00"
         End If
 
         ' The text is converted back to Double on return, rounding half away from zero. With a
