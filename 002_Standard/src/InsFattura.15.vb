@@ -275,12 +275,12 @@ Partial Public Class InsFattura
             c = 3
         End If
 
-        DataGridView2.Rows(c).Cells(0).Value = (DataGridView2.Rows(c).Cells(0).Value + DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(5).Value) * 1
+        DataGridView2.Rows(c).Cells(0).Value = DataGridView2.Rows(c).Cells(0).Value + (DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(5).Value * 1)
         ' Multiplying by 1 makes the cell value a number, so + adds instead of joining two
         ' strings. The conversion follows the current culture, which must use the comma as decimal
         ' separator.
         DataGridView2.Rows(c).Cells(2).Value = DataGridView2.Rows(c).Cells(2).Value + (DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value * 1)
-        DataGridView2.Rows(c).Cells(3).Value = (DataGridView2.Rows(c).Cells(3).Value + DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(8).Value) * 1
+        DataGridView2.Rows(c).Cells(3).Value = DataGridView2.Rows(c).Cells(3).Value + (DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(8).Value * 1)
 
         ' DataGridView3 accumulates columns 7 and 8 across all rates.
         DataGridView3.Rows(0).Cells(0).Value = DataGridView3.Rows(0).Cells(0).Value + (DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value * 1)
@@ -328,9 +328,9 @@ errore:
             iva = Principale.IVA4.Text
         End If
 
-        DataGridView2.Rows(c).Cells(0).Value = (DataGridView2.Rows(c).Cells(0).Value + DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value) * 1
+        DataGridView2.Rows(c).Cells(0).Value = DataGridView2.Rows(c).Cells(0).Value + (DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value * 1)
         DataGridView2.Rows(c).Cells(2).Value = DataGridView2.Rows(c).Cells(2).Value + (DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value * 1)
-        DataGridView2.Rows(c).Cells(3).Value = (DataGridView2.Rows(c).Cells(3).Value + DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(8).Value) * 1
+        DataGridView2.Rows(c).Cells(3).Value = DataGridView2.Rows(c).Cells(3).Value + (DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(8).Value * 1)
 
         DataGridView3.Rows(0).Cells(0).Value = DataGridView3.Rows(0).Cells(0).Value + (DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value * 1)
         DataGridView3.Rows(0).Cells(1).Value = DataGridView3.Rows(0).Cells(1).Value + (DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(8).Value * 1)
