@@ -109,6 +109,7 @@ err_Renamed:
         On Error GoTo err_Renamed
         Dim sql As String
         Dim daLeggere As Integer
+        Dim reader1 As OleDbDataReader = Nothing
         ComboBox5.Items.Clear()
 
         If objConnection.State = ConnectionState.Closed Then
@@ -125,7 +126,7 @@ err_Renamed:
         If daLeggere > 0 Then
             sql = "SELECT CodInterno FROM Materiale"
             Dim cmd1 As OleDbCommand = New OleDbCommand(sql, objConnection)
-            Dim reader1 As OleDbDataReader = cmd1.ExecuteReader()
+            reader1 = cmd1.ExecuteReader()
             Dim i As Integer
             ' The count read first fixes how many rows are read.
             For i = 0 To daLeggere - 1
@@ -143,6 +144,12 @@ err_Renamed:
 
         Exit Sub
 err_Renamed:
+        If reader1 IsNot Nothing AndAlso Not reader1.IsClosed Then
+            reader1.Close()
+        End If
+        If objConnection.State = ConnectionState.Open Then
+            objConnection.Close()
+        End If
         MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString() & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
         Call AppendAllText(Application.StartupPath & "\Error.log", _
              DateTime.Now.Day.ToString _
