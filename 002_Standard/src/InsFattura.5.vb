@@ -162,6 +162,12 @@ Partial Public Class InsFattura
 
 ' The normal path also falls through to here. Err.Number is 0 then, so nothing is shown or logged.
 Errore:
+        If objReader IsNot Nothing AndAlso Not objReader.IsClosed Then
+            objReader.Close()
+        End If
+        If objConnection.State = ConnectionState.Open Then
+            objConnection.Close()
+        End If
         If Err.Number Then
             Dim ErrMsg As String
             ErrMsg = "Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore."
