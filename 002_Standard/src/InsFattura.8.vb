@@ -101,13 +101,13 @@ Partial Public Class InsFattura
             Imposta = Math.Round(Imponibile * Aliquota / 100, 2, MidpointRounding.AwayFromZero)
             ' Quantita reads cell 9 and Prezzo reads cell 1, so the names are the other way round
             ' from the columns. The formula expands to net plus VAT. For example, with cell 9 =
-            ' 10, cell 1 = 2, discount 4 and rate 22: (10 + 8 × 0.22) × 2 − 4 = 19.52, which is
+            ' 10, cell 1 = 2, discount 4 and rate 22: 20 + 16 × 0.22 − 4 = 19.52, which is
             ' net 16 plus VAT 3.52.
-            Totale = Math.Round(((Quantita + (Quantita - (Sconto / Prezzo)) * Aliquota / 100) * Prezzo) - Sconto, 2, MidpointRounding.AwayFromZero)
+            Totale = Math.Round(((Quantita * Prezzo) + ((Quantita * Prezzo) - Sconto) * Aliquota / 100) - Sconto, 2, MidpointRounding.AwayFromZero)
             DataGridView1.Rows(DataGridView1.CurrentRow.Index.ToString).Cells(8).Value = Totale
         Else
             Double.TryParse(TextBox12.Text, P1)
-            P1 = Math.Round(P1, 3, MidpointRounding.AwayFromZero).ToString + scrittura
+            P1 = Math.Round(P1, 3, MidpointRounding.AwayFromZero)
             ' This branch computes (price + cell 9 × rate / 100 − discount) × cell 1. For example,
             ' (10 + 2.2 − 0) × 2 = 24.4.
             DataGridView1.Rows(DataGridView1.CurrentRow.Index.ToString).Cells(8).Value = Math.Round(Math.Round(P1 + (DataGridView1.Rows(DataGridView1.CurrentRow.Index.ToString).Cells(9).Value * (DataGridView1.Rows(DataGridView1.CurrentRow.Index.ToString).Cells(6).Value / 100)) - DataGridView1.Rows(DataGridView1.CurrentRow.Index.ToString).Cells(7).Value, 2, MidpointRounding.AwayFromZero) * DataGridView1.Rows(DataGridView1.CurrentRow.Index.ToString).Cells(1).Value, 2, MidpointRounding.AwayFromZero)
@@ -136,14 +136,19 @@ Errore:
         objCommand = New OleDbCommand(cmdString, objConnection)
         ' OLE DB binds "?" parameters by position, not by name.
         objCommand.Parameters.AddWithValue("?", Sostituto)
-        objReader = objCommand.ExecuteReader
-        ' If no row matches, Read returns False and Item(0) raises an error.
-        objReader.Read()
-        TextBox13.Text = objReader.Item(0).ToString
-        objReader.Close()
-        If objConnection.State = ConnectionState.Open Then
-            objConnection.Close()
-        End If
+        Try
+            objReader = objCommand.ExecuteReader
+            ' If no row matches, Read returns False and Item(0) raises an error.
+            objReader.Read()
+            TextBox13.Text = objReader.Item(0).ToString
+        Finally
+            If objReader IsNot Nothing Then
+                objReader.Close()
+            End If
+            If objConnection.State = ConnectionState.Open Then
+                objConnection.Close()
+            End If
+        End Try
 
 
     End Sub
