@@ -283,9 +283,9 @@ Partial Public Class InsFatturaR
                 rowIndex = 3
         End Select
 
-        DataGridView2.Rows(rowIndex).Cells(0).Value = (DataGridView2.Rows(rowIndex).Cells(0).Value + DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(5).Value) * 1
+        DataGridView2.Rows(rowIndex).Cells(0).Value = (DataGridView2.Rows(rowIndex).Cells(0).Value + DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(5).Value * 1)
         DataGridView2.Rows(rowIndex).Cells(2).Value = (DataGridView2.Rows(rowIndex).Cells(2).Value + DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value * 1)
-        DataGridView2.Rows(rowIndex).Cells(3).Value = (DataGridView2.Rows(rowIndex).Cells(3).Value + DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(8).Value) * 1
+        DataGridView2.Rows(rowIndex).Cells(3).Value = (DataGridView2.Rows(rowIndex).Cells(3).Value + DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(8).Value * 1)
 
         ' Multiplying by 1 turns the cell text into a number, so + adds the values instead of
         ' joining two strings.
@@ -341,9 +341,9 @@ Errore:
                 rowIndex = 3
                 magazzino = Principale.IVA4.Text
         End Select
-        DataGridView2.Rows(rowIndex).Cells(0).Value = (DataGridView2.Rows(rowIndex).Cells(0).Value + DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value) * 1
+        DataGridView2.Rows(rowIndex).Cells(0).Value = (DataGridView2.Rows(rowIndex).Cells(0).Value + (DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value * 1))
         DataGridView2.Rows(rowIndex).Cells(2).Value = (DataGridView2.Rows(rowIndex).Cells(2).Value + (DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value * 1))
-        DataGridView2.Rows(rowIndex).Cells(3).Value = (DataGridView2.Rows(rowIndex).Cells(3).Value + DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(8).Value) * 1
+        DataGridView2.Rows(rowIndex).Cells(3).Value = (DataGridView2.Rows(rowIndex).Cells(3).Value + (DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(8).Value * 1))
 
         DataGridView3.Rows(0).Cells(0).Value = (DataGridView3.Rows(0).Cells(0).Value + (DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value * 1))
         DataGridView3.Rows(0).Cells(1).Value = (DataGridView3.Rows(0).Cells(1).Value + (DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(8).Value * 1))
