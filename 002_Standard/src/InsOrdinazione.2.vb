@@ -14,6 +14,7 @@ Partial Public Class InsOrdinazione
         On Error GoTo Err_
 
         ComboBox1.Items.Clear()
+        Dim DR1 As OleDbDataReader = Nothing
         ' The connection is shared with other methods, so it is opened only when closed.
         If objConnection.State = ConnectionState.Closed Then objConnection.Open()
         Dim StrSql As String = "SELECT count(*) FROM Fornitori"
@@ -27,7 +28,7 @@ Partial Public Class InsOrdinazione
         If NumElementi > 0 Then
             StrSql = "SELECT ID,RagioneSociale,Cognome,Nome FROM Fornitori ORDER BY RagioneSociale, Cognome, Nome"
             Dim Cmd1 = New OleDbCommand(StrSql, objConnection)
-            Dim DR1 As OleDbDataReader = Cmd1.ExecuteReader
+            DR1 = Cmd1.ExecuteReader
 
             ' This reads exactly NumElementi rows, the number returned by the count query.
             ReDim CLIENTE(NumElementi - 1)
@@ -51,6 +52,9 @@ Partial Public Class InsOrdinazione
 ' Success also falls through to this label, so only a nonzero Err number counts as a failure.
 Err_:
         If Err().Number <> 0 Then
+            If DR IsNot Nothing AndAlso Not DR.IsClosed Then DR.Close()
+            If DR1 IsNot Nothing AndAlso Not DR1.IsClosed Then DR1.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString() & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim appPath As String = System.Windows.Forms.Application.StartupPath + "\Error.log"
             Dim strs(17) As String
@@ -116,6 +120,8 @@ Err_:
 
 Err_:
         If Err().Number <> 0 Then
+            If DR IsNot Nothing AndAlso Not DR.IsClosed Then DR.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString() & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim appPath As String = System.Windows.Forms.Application.StartupPath + "\Error.log"
             Dim strs(17) As String
