@@ -51,7 +51,9 @@ Partial Public Class InsOrdinazione
 
         If System.IO.File.Exists(LOGON) Then
 
-            e.Graphics.DrawImage(Bitmap.FromFile(LOGON), 40, 10, 200, 100)
+            Dim imgLogo As Image = Bitmap.FromFile(LOGON)
+            e.Graphics.DrawImage(imgLogo, 40, 10, 200, 100)
+            imgLogo.Dispose()
 
             sqlText = DatiOrdinazione.Item(1).ToString()
             e.Graphics.DrawString(sqlText, FntRagSoc, Brushes.Black, 40, 111)
@@ -203,7 +205,7 @@ Partial Public Class InsOrdinazione
                     ' therefore assume a culture whose decimal separator is a comma. Under a dot
                     ' culture every value takes the ",00" branch.
                     If UBound(Split(ImpAppoggio1, ",")) = 1 Then
-                        If tmp.LastIndexOf(",") = (tmp.Length - 2) Then
+                        If ImpAppoggio1.ToString.LastIndexOf(",") = (ImpAppoggio1.ToString.Length - 2) Then
                             DeltaX = 10
                             appoggio2 = "0"
                         ElseIf tmp.LastIndexOf(",") = (tmp.Length - 1) Then
@@ -227,7 +229,7 @@ Partial Public Class InsOrdinazione
                     SSTotImp1 = ImptotAppIVA2.ToString.Substring(0, ImptotAppIVA2.ToString.IndexOf(",") + 2)
 
                     If UBound(Split(ImptotAppIVA2, ",")) = 1 Then
-                        If SSTotImp1.LastIndexOf(",") = (SSTotImp1.Length - 2) Then
+                        If ImptotAppIVA2.ToString.LastIndexOf(",") = (ImptotAppIVA2.ToString.Length - 2) Then
                             DeltaX = 10
                             appoggio2 = "0"
                         ElseIf SSTotImp1.LastIndexOf(",") = (SSTotImp1.Length - 1) Then
@@ -252,7 +254,7 @@ Partial Public Class InsOrdinazione
                     totImptotAppIVA2BO = Math.Round(totImptotAppIVA2BO, 2, MidpointRounding.AwayFromZero)   ' correzione errore millesimo
                     SSTotImp2 = totImptotAppIVA2BO.ToString.Substring(0, totImptotAppIVA2BO.ToString.IndexOf(",") + 2)
                     If UBound(Split(totImptotAppIVA2BO, ",")) = 1 Then
-                        If SSTotImp2.LastIndexOf(",") = (SSTotImp2.Length - 2) Then
+                        If totImptotAppIVA2BO.ToString.LastIndexOf(",") = (totImptotAppIVA2BO.ToString.Length - 2) Then
                             DeltaX = 10
                             appoggio2 = "0"
                         ElseIf SSTotImp2.LastIndexOf(",") = (SSTotImp2.Length - 1) Then
@@ -270,7 +272,7 @@ Partial Public Class InsOrdinazione
 
                     SSTotImp3 = ImptotAppIVA3.ToString.Substring(0, ImptotAppIVA3.ToString.IndexOf(",") + 2)
                     If UBound(Split(ImptotAppIVA3, ",")) = 1 Then
-                        If SSTotImp3.LastIndexOf(",") = (SSTotImp3.Length - 2) Then
+                        If ImptotAppIVA3.ToString.LastIndexOf(",") = (ImptotAppIVA3.ToString.Length - 2) Then
                             DeltaX = 10
                             appoggio2 = "0"
                         ElseIf SSTotImp3.LastIndexOf(",") = (SSTotImp3.Length - 1) Then
@@ -291,7 +293,7 @@ Partial Public Class InsOrdinazione
                     totImptotAppIVA3BO = Math.Round(totImptotAppIVA3BO, 2, MidpointRounding.AwayFromZero) ' correzione errore millesimo
                     SSTotImp4 = totImptotAppIVA3BO.ToString.Substring(0, totImptotAppIVA3BO.ToString.IndexOf(",") + 2)
                     If UBound(Split(totImptotAppIVA3BO, ",")) = 1 Then
-                        If SSTotImp4.LastIndexOf(",") = (SSTotImp4.Length - 2) Then
+                        If totImptotAppIVA3BO.ToString.LastIndexOf(",") = (totImptotAppIVA3BO.ToString.Length - 2) Then
                             DeltaX = 10
                             appoggio2 = "0"
                         ElseIf SSTotImp4.LastIndexOf(",") = (SSTotImp4.Length - 1) Then
@@ -311,7 +313,7 @@ Partial Public Class InsOrdinazione
                     ' This tests the truncated text rather than the number. The result is the
                     ' same, because truncation keeps the comma whenever there is one.
                     If UBound(Split(SSTotImpIVA4, ",")) = 1 Then
-                        If SSTotImpIVA4.LastIndexOf(",") = (SSTotImpIVA4.Length - 2) Then
+                        If ImptotAppIVA4.ToString.LastIndexOf(",") = (ImptotAppIVA4.ToString.Length - 2) Then
                             DeltaX = 10
                             appoggio2 = "0"
                         ElseIf SSTotImpIVA4.LastIndexOf(",") = (SSTotImpIVA4.Length - 1) Then
@@ -331,7 +333,7 @@ Partial Public Class InsOrdinazione
                     totImptotAppIVA4BO = Math.Round(totImptotAppIVA4BO, 2, MidpointRounding.AwayFromZero) ' correzione errore millesimo
                     SSTotIVA4 = totImptotAppIVA4BO.ToString.Substring(0, totImptotAppIVA4BO.ToString.IndexOf(",") + 2)
                     If UBound(Split(totImptotAppIVA4BO, ",")) = 1 Then
-                        If SSTotIVA4.LastIndexOf(",") = (SSTotIVA4.Length - 2) Then
+                        If totImptotAppIVA4BO.ToString.LastIndexOf(",") = (totImptotAppIVA4BO.ToString.Length - 2) Then
                             DeltaX = 10
                             appoggio2 = "0"
                         ElseIf SSTotIVA4.LastIndexOf(",") = (SSTotIVA4.Length - 1) Then
@@ -356,7 +358,7 @@ Partial Public Class InsOrdinazione
             SSTotIVABI = totIVABI.ToString.Substring(0, totIVABI.ToString.IndexOf(",") + 2)
 
             If UBound(Split(totIVABI, ",")) = 1 Then
-                If SSTotIVABI.LastIndexOf(",") = (SSTotIVABI.Length - 2) Then
+                If totIVABI.ToString.LastIndexOf(",") = (totIVABI.ToString.Length - 2) Then
                     DeltaX = 10
                     appoggio2 = "0"
                 ElseIf SSTotIVABI.LastIndexOf(",") = (SSTotIVABI.Length - 1) Then
@@ -375,7 +377,7 @@ Partial Public Class InsOrdinazione
             TotAloBI = ImpAppoggio1 + ImptotAppIVA2 + ImptotAppIVA3 + ImptotAppIVA4
             SSTotAloBI = TotAloBI.ToString.Substring(0, TotAloBI.ToString.IndexOf(",") + 2)
             If UBound(Split(TotAloBI, ",")) = 1 Then
-                If SSTotAloBI.LastIndexOf(",") = (SSTotAloBI.Length - 2) Then
+                If TotAloBI.ToString.LastIndexOf(",") = (TotAloBI.ToString.Length - 2) Then
                     DeltaX = 10
                     appoggio2 = "0"
                 ElseIf SSTotAloBI.LastIndexOf(",") = (SSTotAloBI.Length - 1) Then
@@ -398,7 +400,7 @@ Partial Public Class InsOrdinazione
             TotMerce = TotAloBI - totIVABI + TextBox15.Text * 1 + TextBox16.Text * 1 + TextBox17.Text * 1
             SSTotMerce = TotMerce.ToString.Substring(0, TotMerce.ToString.IndexOf(",") + 2)
             If UBound(Split(TotMerce, ",")) = 1 Then
-                If SSTotMerce.LastIndexOf(",") = (SSTotMerce.Length - 2) Then
+                If TotMerce.ToString.LastIndexOf(",") = (TotMerce.ToString.Length - 2) Then
                     DeltaX = 10
                     appoggio2 = "0"
                 ElseIf SSTotMerce.LastIndexOf(",") = (SSTotMerce.Length - 1) Then
@@ -418,7 +420,7 @@ Partial Public Class InsOrdinazione
             TotImpBO = totBollo + totImptotAppIVA2BO + totImptotAppIVA3BO + totImptotAppIVA4BO
             SSTotImpBO = TotImpBO.ToString.Substring(0, TotImpBO.ToString.IndexOf(",") + 2)
             If UBound(Split(TotImpBO, ",")) = 1 Then
-                If SSTotImpBO.LastIndexOf(",") = (SSTotImpBO.Length - 2) Then
+                If TotImpBO.ToString.LastIndexOf(",") = (TotImpBO.ToString.Length - 2) Then
                     DeltaX = 10
                     appoggio2 = "0"
                 ElseIf SSTotImpBO.LastIndexOf(",") = (SSTotImpBO.Length - 1) Then
@@ -529,5 +531,17 @@ errPrintOrd:
         Else
 
         End If
+        If DatiOrdinazione IsNot Nothing AndAlso Not DatiOrdinazione.IsClosed Then
+            DatiOrdinazione.Close()
+        End If
+        If objConnection.State = ConnectionState.Open Then
+            objConnection.Close()
+        End If
+        FntPiccolo.Dispose()
+        FntNormale.Dispose()
+        FntGrassettoNormale.Dispose()
+        FntGrassettoPiccolo.Dispose()
+        FntGrassetto.Dispose()
+        FntRagSoc.Dispose()
     End Sub
 End Class
