@@ -38,6 +38,7 @@ Partial Public Class InsOrdinazione
             pedice = 3
             aliqiva = Principale.IVA4.Text
         End If
+        Dim scontoInserito As Double = CDbl(TextBox14.Text)
         ' Subtracts the line's old amounts from its VAT row before the cells are overwritten
         ' below; doing this after the rewrite would subtract the new values instead. If no rate
         ' matches, pedice stays 0 and the first row is adjusted.
@@ -115,7 +116,7 @@ Partial Public Class InsOrdinazione
         Else
 
             Double.TryParse(TextBox12.Text, Prezzo4datagrid)
-            Prezzo4datagrid = Math.Round(Prezzo4datagrid, 3, MidpointRounding.AwayFromZero) & codicec
+            Prezzo4datagrid = Math.Round(Prezzo4datagrid, 3, MidpointRounding.AwayFromZero)
             ' Without a discount: (price + price × rate/100 − cell 7), rounded, times qty.
             ' Example: price 10, rate 22, qty 2 gives 12.2 × 2 = 24.4.
             DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(8).Value = Math.Round(Math.Round((Prezzo4datagrid) + (DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(4).Value * ((DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(6).Value / 100))) - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value, 2, MidpointRounding.AwayFromZero) * DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(1).Value, 2, MidpointRounding.AwayFromZero)
@@ -186,10 +187,12 @@ Errore:
 
         datareader = sqlcommand.ExecuteReader
 
-        datareader.Read()
-
         ' Shows the description (CONTENUTO) of the chosen VAT category.
-        TextBox13.Text = datareader(0).ToString
+        If datareader.Read() Then
+            TextBox13.Text = datareader(0).ToString
+        Else
+            TextBox13.Text = ""
+        End If
 
         datareader.Close()
         If objConnection.State = ConnectionState.Open Then
