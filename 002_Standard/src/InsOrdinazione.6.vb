@@ -74,8 +74,7 @@ Partial Public Class InsOrdinazione
     Private Sub ComboBox5_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox5.SelectedIndexChanged
         On Error GoTo gestisci
 
-        ' An earlier error jumps past the Close below, so the connection may still be open here.
-        ' It is opened only when closed.
+        ' The connection is opened only when closed.
         If objConnection.State = ConnectionState.Closed Then
             objConnection.Open()
         End If
@@ -106,6 +105,12 @@ Partial Public Class InsOrdinazione
 ' 0 because the statements carry no line numbers.
 gestisci:
         If Err.Number <> 0 Then
+            If objreader3 IsNot Nothing AndAlso Not objreader3.IsClosed Then
+                objreader3.Close()
+            End If
+            If objConnection.State = ConnectionState.Open Then
+                objConnection.Close()
+            End If
             MsgBox("Unexpected error " & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             System.IO.File.AppendAllText(Application.StartupPath & "\Error.log", DateTime.Now.Day.ToString + "/" + DateTime.Now.Month.ToString + "/" + DateTime.Now.Year.ToString + " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCr & vbLf)
         Else
