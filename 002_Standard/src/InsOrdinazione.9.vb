@@ -60,7 +60,7 @@ Partial Public Class InsOrdinazione
             RadioButton1.Visible = False
             RadioButton2.Visible = False
             RadioButton2.Checked = True
-        ElseIf TextBox20.Text <> "" And TextBox19.Text = "" Or TextBox21.Text = "" Then
+        ElseIf TextBox20.Text <> "" And (TextBox19.Text = "" Or TextBox21.Text = "") Then
             PictureBox3.Visible = False
             Label28.Visible = False
             RadioButton1.Visible = False
@@ -92,6 +92,8 @@ Partial Public Class InsOrdinazione
 ErrorHandler:
         ' Every runtime error in this method ends here: it shows a message, appends a line to
         ' Error.log in the startup folder, and clears the error.
+        If MyReader IsNot Nothing AndAlso Not MyReader.IsClosed Then MyReader.Close()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
         If Err.Number <> 0 Then
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString() & vbCrLf & _
            "Contattare il Fornitore del Software per segnalare l'errore.")
