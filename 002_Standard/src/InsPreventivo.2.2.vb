@@ -101,7 +101,7 @@ GESTIONE_ERRORI:
             ' The loop reads exactly as many rows as the earlier count returned. Rows are added in
             ' the order the database gives them, since there is no ORDER BY.
             For Count = 0 To LenCLIENTE - 1
-                OjbDataReader.Read()
+                If Not OjbDataReader.Read() Then Exit For
                 ComboBox5.Items.Add(OjbDataReader.Item(0))
             Next
             OjbDataReader.Close()
@@ -194,6 +194,8 @@ GESTIONE_ERRORI:
         If Err.Number <> 0 Then
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             System.IO.File.AppendAllText(Application.StartupPath & "\Error.log", Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " " & "Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - " & "Error Number: " & Err.Number & " " & "Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
+            If Not OjbDataReader Is Nothing AndAlso Not OjbDataReader.IsClosed Then OjbDataReader.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             Exit Sub
         End If
 
@@ -208,6 +210,8 @@ GESTIONE_ERRORI:
         Dim VarTesto As String          'variabile contenente il testo della query SQL
         Dim objCommand0 As OleDb.OleDbCommand           'dichiaro un oggetto connessione e dei comandi da impartire
         Dim objDataReader As OleDb.OleDbDataReader          'dichiaro un oggetto per la lettura delle tuple
+
+        If ComboBox1.SelectedIndex < 0 Then Exit Sub
 
         If objConnection.State = ConnectionState.Closed Then objConnection.Open()       'apro la connessione con il database
 
