@@ -35,6 +35,7 @@ Partial Public Class InsPreventivo
 
     Private Sub riempidaticlienti()
         On Error GoTo Err_Handler
+        If ComboBox1.SelectedIndex < 0 Then Exit Sub
         If objConnection.State = ConnectionState.Closed Then
             objConnection.Open()
         End If
@@ -96,6 +97,12 @@ Partial Public Class InsPreventivo
 ' logged.
 Err_Handler:
         If (Err.Number <> 0) Then
+            If objDataReader IsNot Nothing AndAlso Not objDataReader.IsClosed Then
+                objDataReader.Close()
+            End If
+            If objConnection.State = ConnectionState.Open Then
+                objConnection.Close()
+            End If
             MsgBox("Unexpected error" & Str(Err.Number) & _
                         " in Form " & Me.Name.ToString & vbCrLf & _
                             "Contattare il Fornitore del Software per segnalare l'errore.")
