@@ -66,10 +66,13 @@ Partial Public Class InsPreventivo
         End If
 
 ' A successful run also falls through to this label, where Err.Number is 0 and nothing is
-' reported. On the error path the connection is not closed here.
+' reported. On the error path the readers and the connection are closed here.
 Errore_Handler:
 
         If Err.Number() <> 0 Then
+            If Not objDr1 Is Nothing AndAlso Not objDr1.IsClosed Then objDr1.Close()
+            If Not objDr2 Is Nothing AndAlso Not objDr2.IsClosed Then objDr2.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Err.Number().ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             ' The date and time are written without zero padding, for day/month/year and
             ' hour:minute.
@@ -136,6 +139,9 @@ Errore_Handler:
 Errore_Handler:
 
         If Err.Number() <> 0 Then
+            If Not objDr1 Is Nothing AndAlso Not objDr1.IsClosed Then objDr1.Close()
+            If Not objDr2 Is Nothing AndAlso Not objDr2.IsClosed Then objDr2.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Err.Number().ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             File.AppendAllText(Application.StartupPath & "\Error.log", DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl() & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
             Exit Sub
@@ -427,11 +433,11 @@ Errore_Handler:
         End If
 
         'Scarico del subtotale del prodotto a nuovo aggiunto
-        Me.DataGridView2.Rows.Item(iva).Cells(0).Value = (Me.DataGridView2.Rows.Item(iva).Cells(0).Value + Me.DataGridView1.Rows.Item(Me.DataGridView1.Rows.Count - 1).Cells(5).Value) * 1
+        Me.DataGridView2.Rows.Item(iva).Cells(0).Value = Me.DataGridView2.Rows.Item(iva).Cells(0).Value + (Me.DataGridView1.Rows.Item(Me.DataGridView1.Rows.Count - 1).Cells(5).Value * 1)
         ' Multiplying the row value by 1 first makes it numeric, so the + adds to the stored total
         ' instead of joining two strings.
         Me.DataGridView2.Rows.Item(iva).Cells(2).Value = Me.DataGridView2.Rows.Item(iva).Cells(2).Value + (Me.DataGridView1.Rows.Item(Me.DataGridView1.Rows.Count - 1).Cells(7).Value * 1)
-        Me.DataGridView2.Rows.Item(iva).Cells(3).Value = (Me.DataGridView2.Rows.Item(iva).Cells(3).Value + Me.DataGridView1.Rows.Item(Me.DataGridView1.Rows.Count - 1).Cells(8).Value) * 1
+        Me.DataGridView2.Rows.Item(iva).Cells(3).Value = Me.DataGridView2.Rows.Item(iva).Cells(3).Value + (Me.DataGridView1.Rows.Item(Me.DataGridView1.Rows.Count - 1).Cells(8).Value * 1)
         ' The overall totals take the same cells 7 and 8 of the new row that were added to columns
         ' 2 and 3 of its VAT row.
         Me.DataGridView3.Rows.Item(0).Cells(0).Value = Me.DataGridView3.Rows.Item(0).Cells(0).Value + (Me.DataGridView1.Rows.Item(Me.DataGridView1.Rows.Count - 1).Cells(7).Value * 1)
