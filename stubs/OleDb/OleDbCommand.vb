@@ -26,6 +26,11 @@ Namespace Global.System.Data.OleDb
             mConnessione = connection
         End Sub
 
+        Public Sub New(ByVal cmdText As String, ByVal connection As OleDbConnection, ByVal transaction As OleDbTransaction)
+            Me.New(cmdText, connection)
+            DbTransaction = transaction
+        End Sub
+
         Public Overrides Property CommandText() As String
             Get
                 Return mTesto
@@ -85,6 +90,7 @@ Namespace Global.System.Data.OleDb
         Private Function Esegui(ByVal comportamento As CommandBehavior) As OleDbDataReader
             If mConnessione Is Nothing Then Throw New InvalidOperationException("Connection property has not been initialized.")
             If mConnessione.State <> ConnectionState.Open Then Throw New InvalidOperationException("The command requires an open and available Connection. The connection's current state is closed.")
+            If mConnessione.Transazione IsNot Nothing AndAlso DbTransaction IsNot mConnessione.Transazione Then Throw New InvalidOperationException("Execute requires the command to have a transaction object when the connection assigned to the command is in a pending local transaction.  The Transaction property of the command has not been initialized.")
             Return mConnessione.Esegui(mTesto, mParametri, comportamento)
         End Function
 

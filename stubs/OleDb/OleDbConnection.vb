@@ -24,6 +24,7 @@ Namespace Global.System.Data.OleDb
         Private mProprietà As String = ""
         Private mModo As ModoJet = ModoJet.Database
         Private mInterna As SqliteConnection
+        Private mTransazione As OleDbTransaction
 
         Public Sub New()
         End Sub
@@ -107,6 +108,7 @@ Namespace Global.System.Data.OleDb
 
         Public Overrides Sub Close()
             If mInterna Is Nothing Then Return
+            mTransazione = Nothing
             mInterna.Close()
             mInterna.Dispose()
             mInterna = Nothing
@@ -125,9 +127,29 @@ Namespace Global.System.Data.OleDb
             Throw New NotSupportedException()
         End Sub
 
-        Protected Overrides Function BeginDbTransaction(ByVal isolationLevel As IsolationLevel) As DbTransaction
-            Throw New NotSupportedException()
+        ''' <summary>One transaction at a time, as Jet: its commands run inside it until Commit or Rollback; closing the connection rolls it back.</summary>
+        Public Shadows Function BeginTransaction() As OleDbTransaction
+            If State <> ConnectionState.Open Then Throw New InvalidOperationException("The connection is closed.")
+            If mTransazione IsNot Nothing Then Throw New InvalidOperationException("OleDbConnection does not support parallel transactions.")
+            EseguiSemplice("BEGIN")
+            mTransazione = New OleDbTransaction(Me)
+            Return mTransazione
         End Function
+
+        Protected Overrides Function BeginDbTransaction(ByVal isolationLevel As IsolationLevel) As DbTransaction
+            Return BeginTransaction()
+        End Function
+
+        Friend ReadOnly Property Transazione() As OleDbTransaction
+            Get
+                Return mTransazione
+            End Get
+        End Property
+
+        Friend Sub ChiudiTransazione(ByVal conferma As Boolean)
+            mTransazione = Nothing
+            EseguiSemplice(If(conferma, "COMMIT", "ROLLBACK"))
+        End Sub
 
         Protected Overrides Function CreateDbCommand() As DbCommand
             Return New OleDbCommand("", Me)
@@ -164,7 +186,7 @@ Namespace Global.System.Data.OleDb
             Dim ddl As Boolean = testo.TrimStart.StartsWith("CREATE", StringComparison.OrdinalIgnoreCase) OrElse
                 testo.TrimStart.StartsWith("ALTER", StringComparison.OrdinalIgnoreCase) OrElse
                 testo.TrimStart.StartsWith("DROP", StringComparison.OrdinalIgnoreCase)
-            Dim transazione As Boolean = istruzioni.Count > 1 OrElse (istruzioni.Count = 1 AndAlso istruzioni(0).Ricostruzione IsNot Nothing)
+            Dim transazione As Boolean = mTransazione Is Nothing AndAlso (istruzioni.Count > 1 OrElse (istruzioni.Count = 1 AndAlso istruzioni(0).Ricostruzione IsNot Nothing))
             Try
                 If transazione Then EseguiSemplice("BEGIN")
                 Dim p As Integer = 0
@@ -260,6 +282,40 @@ Namespace Global.System.Data.OleDb
         Partial Private Sub LeggiTabellaEsterna(ByVal nome As String, ByRef tabella As DataTable)
         End Sub
 
+    End Class
+
+    Public NotInheritable Class OleDbTransaction
+        Inherits DbTransaction
+
+        Private mConnessione As OleDbConnection
+
+        Friend Sub New(ByVal connessione As OleDbConnection)
+            mConnessione = connessione
+        End Sub
+
+        Protected Overrides ReadOnly Property DbConnection() As DbConnection
+            Get
+                Return mConnessione
+            End Get
+        End Property
+
+        Public Overrides ReadOnly Property IsolationLevel() As IsolationLevel
+            Get
+                Return IsolationLevel.ReadCommitted
+            End Get
+        End Property
+
+        Public Overrides Sub Commit()
+            If mConnessione Is Nothing Then Throw New InvalidOperationException("This OleDbTransaction has completed; it is no longer usable.")
+            mConnessione.ChiudiTransazione(True)
+            mConnessione = Nothing
+        End Sub
+
+        Public Overrides Sub Rollback()
+            If mConnessione Is Nothing Then Throw New InvalidOperationException("This OleDbTransaction has completed; it is no longer usable.")
+            mConnessione.ChiudiTransazione(False)
+            mConnessione = Nothing
+        End Sub
     End Class
 
     Public NotInheritable Class OleDbSchemaGuid
