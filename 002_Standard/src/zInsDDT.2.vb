@@ -128,6 +128,8 @@ Error_Handler:
             System.IO.File.AppendAllText(st2, String.Concat(valore))
 
         End If
+        If SQLREAD IsNot Nothing AndAlso Not SQLREAD.IsClosed Then SQLREAD.Close()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
 
 
     End Sub
@@ -152,6 +154,7 @@ Error_Handler:
         End If
 
         'PER ANTEPRIMA E STAMPA
+        If PrintPreviewDialog1 IsNot Nothing Then PrintPreviewDialog1.Dispose()
         PrintPreviewDialog1 = New PrintPreviewDialog
         PrintPreviewDialog1.Document = PrintDocument1
         ' An empty TextBox8 leaves the default printer in place.
