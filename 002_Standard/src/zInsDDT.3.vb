@@ -49,7 +49,9 @@ Partial Public Class zInsDDT
         ' With a logo, the 200x100 image fills the top left and the company data follows below it
         ' in a small font. Without one, the data takes that space in a larger bold font.
         If System.IO.File.Exists(logoPath) Then
-            e.Graphics.DrawImage(Image.FromFile(logoPath), 40, 10, 200, 100)
+            Dim logo As Image = Image.FromFile(logoPath)
+            e.Graphics.DrawImage(logo, 40, 10, 200, 100)
+            logo.Dispose()
             Str = read(1).ToString
             e.Graphics.DrawString(Str, FontItem6, Brushes.Black, 40, 111)
             Str = read(2).ToString + "   N° " + read(3).ToString
@@ -459,6 +461,12 @@ ErrorHandler:
         ' The label is also reached after a normal finish, when Err.Number is 0 and nothing is
         ' reported.
         If Err.Number <> 0 Then
+            STARTC = 0
+            ENDC = 0
+            NumPagParziale = 1
+            NumeroRighe = DataGridView1.Rows.Count()
+            NumPagine = Int(1 + ((DataGridView1.Rows.Count / 20) - 0.01))
+            RIGHEfatte = 0
             Dim message = "Unexpected error" + Err.Number.ToString + " in Form " + Me.Name.ToString + vbNewLine + "Contattare il Fornitori del Software per segnalare l'errore."
 
             ' Display message.
@@ -473,6 +481,14 @@ ErrorHandler:
             System.IO.File.AppendAllText(logPath, messaggiolog)
 
         End If
+        If read IsNot Nothing AndAlso Not read.IsClosed Then read.Close()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
+        FontItem.Dispose()
+        FontItem2.Dispose()
+        FontItem3.Dispose()
+        FontItem4.Dispose()
+        FontItem5.Dispose()
+        FontItem6.Dispose()
 
     End Sub
 
