@@ -15,7 +15,9 @@ Partial Public Class InsDDT
         On Error GoTo ErrorHandler
 
         Dim journall
+        Dim rigaAggiunta As Boolean = False
         DataGridView1.Rows.Add(1)
+        rigaAggiunta = True
         ' A price with exactly one comma is kept as typed; any other gets ",00" appended, so "12"
         ' becomes "12,00".
         If UBound(Split(TextBox12.Text, ",")) = 1 Then 'controllo inserimento prezzo
@@ -99,6 +101,7 @@ Partial Public Class InsDDT
 ' Shows the error number, then appends the date, number and description to Error.log in the
 ' application's start folder.
 ErrorHandler:
+        If rigaAggiunta Then DataGridView1.Rows.RemoveAt(DataGridView1.Rows.Count - 1)
         MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & (Me.Name.ToString) & vbCrLf & "Contattare il Fornitori del Software per segnalare l'errore.")
         Dim FileName As String = Application.StartupPath & "\Error.log"
         System.IO.File.AppendAllText(FileName, DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & (Me.Name.ToString) & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
@@ -345,6 +348,8 @@ ErrorHandler:
         Exit Sub
 
 ErrorHandler:
+        If objDataReader IsNot Nothing AndAlso Not objDataReader.IsClosed Then objDataReader.Close()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
         MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & (Me.Name.ToString) & vbCrLf & "Contattare il Fornitori del Software per segnalare l'errore.")
         Dim FileName As String = Application.StartupPath & "\Error.log"
         System.IO.File.AppendAllText(FileName, DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & (Me.Name.ToString) & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
