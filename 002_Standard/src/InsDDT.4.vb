@@ -312,9 +312,8 @@ errHandler:
         Dim nn1 As Double
         Dim nn2 As Double
 
-        ' In this handler the bound is TextBox12 alone, with no TextBox10 factor.
         nn1 = TextBox14.Text
-        nn2 = TextBox12.Text
+        nn2 = TextBox12.Text * 1 * TextBox10.Text
 
         If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And nn1 <= nn2 Then
             Button5.Enabled = True
@@ -366,10 +365,12 @@ errHandler:
             Button6.Enabled = False
         End If
 
-        ' The row must be inserted first, because aggiornatotali reads the last grid row.
+        ' The row must be inserted first, because aggiornatotali reads the last grid row. A row
+        ' that inserisciriga could not fill is taken back out, and then there is nothing to add.
+        Dim righe As Integer = DataGridView1.Rows.Count
         inserisciriga()
 
-        aggiornatotali()
+        If DataGridView1.Rows.Count > righe Then aggiornatotali()
 
     End Sub
 
