@@ -10,9 +10,11 @@ Partial Public Class zInsDDT
 
         Dim divisore As Double
         Dim valorecella8
+        Dim rigaAggiunta As Boolean = False
 
 
         DataGridView1.Rows.Add(1)
+        rigaAggiunta = True
 
 
         'CONTROLLO SE IL VALORE E' CON DECIMALE O INTERO, SE INTERO CI AGGIUNGO ,00
@@ -53,8 +55,8 @@ Partial Public Class zInsDDT
 
         divisore = (DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(5).Value) - (DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value)
         ' Any amount other than 0, including one under 1 such as 0,50, takes this branch. An empty
-        ' TextBox14 already fails at the conversion above, and the row added at the start stays
-        ' partly filled.
+        ' TextBox14 already fails at the conversion above, and the handler takes the row added at
+        ' the start back out.
         If CDbl(TextBox14.Text) <> 0 Then
             Dim costounitario, qtafatta, imponibile, ivaimp, qta As Double
             Dim iva As Integer
@@ -97,6 +99,7 @@ exitsub:
         ' Any error above lands here. It is shown to the user and appended as one line to
         ' Error.log in the startup folder.
         If Err.Number <> 0 Then 'GESTIONE DELL'ERRORE
+            If rigaAggiunta Then DataGridView1.Rows.RemoveAt(DataGridView1.Rows.Count - 1)
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbNewLine & "Contattare il Fornitori del Software per segnalare l'errore.")
             'write message to log
             IO.File.AppendAllText(Application.StartupPath & "\Error.log", Now.Day.ToString & "/" & Now.Month.ToString & "/" & Now.Year.ToString & " Ora:" & Now.Hour & ":" & Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbNewLine)
@@ -348,6 +351,8 @@ exitsub:
 
 
         If Err.Number <> 0 Then 'GESTIONE DELL'ERRORE
+            If myReader IsNot Nothing AndAlso Not myReader.IsClosed Then myReader.Close()
+            If objConnection.State = 1 Then objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbNewLine & "Contattare il Fornitori del Software per segnalare l'errore.")
             'write message to log
             IO.File.AppendAllText(Application.StartupPath & "\Error.log", Now.Day.ToString & "/" & Now.Month.ToString & "/" & Now.Year.ToString & " Ora:" & Now.Hour & ":" & Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbNewLine)
