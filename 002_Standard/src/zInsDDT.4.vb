@@ -255,7 +255,7 @@ errhandler:
     Private Sub ComboBox2_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboBox2.SelectedIndexChanged
         On Error Resume Next
         Dim importoTotaleDaControllare As Double = TextBox14.Text
-        Dim totaleConcorrente As Double = TextBox12.Text
+        Dim totaleConcorrente As Double = (TextBox12.Text) * 1 * TextBox10.Text
         If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And importoTotaleDaControllare <= totaleConcorrente Then
             Button5.Enabled = True
         Else
@@ -301,9 +301,11 @@ errhandler:
             Button6.Enabled = False
         End If
         ' The line must be in DataGridView1 before aggiornatotali runs, because aggiornatotali
-        ' reads the last row.
+        ' reads the last row. A line that inserisciriga could not fill is taken back out, and then
+        ' there is nothing to add.
+        Dim righe As Integer = DataGridView1.Rows.Count
         inserisciriga()
-        aggiornatotali()
+        If DataGridView1.Rows.Count > righe Then aggiornatotali()
     End Sub
     ''' <summary>
     ''' Adds the newest row of DataGridView1 to the subtotal row for its VAT rate in DataGridView2
