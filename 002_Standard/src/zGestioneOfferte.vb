@@ -169,8 +169,8 @@ Public Class zGestioneOfferte
                 myCommand.Parameters.AddWithValue("@id", DataGridView1.Item(0, DataGridView1.CurrentRow.Index).Value)
                 myReader = myCommand.ExecuteReader()
                 myReader.Read()
-                ' TextBox76 is set only after the image loads. If Load throws, TextBox76 keeps
-                ' whatever path it held before, because clearOfferta does not reset it.
+                ' TextBox76 is set only after the image loads. If Load throws, TextBox76 stays
+                ' empty, as clearOfferta left it.
                 PictureBox1.Load(myReader(0).ToString())
                 TextBox76.Text = myReader(0).ToString()
                 myReader.Close()
@@ -212,8 +212,8 @@ Public Class zGestioneOfferte
                 ' Fields are read by position, so the table's column order must stay as follows. 0
                 ' is ID, 1 is CodiceOfferta, 2 is Titolo. 3-8, 9-14 and 15-20 hold Titolo, Codice,
                 ' three rows and price for offers 1, 2 and 3. 21 is imgO and 22 is noteO.
-                PictureBox1.Load(myReader(21).ToString())
                 TextBox76.Text = myReader(21).ToString()
+                PictureBox1.Load(myReader(21).ToString())
             Catch ex As Exception
                 PictureBox1.Image = PictureBox11.InitialImage
             End Try
@@ -250,11 +250,13 @@ Public Class zGestioneOfferte
     End Sub
 
     ''' <summary>
-    ''' Prices reset to "0,00", the same text the designer sets. TextBox76, TextBox87 and both
-    ''' pictures are left as they are.
+    ''' Prices reset to "0,00", the same text the designer sets. Both pictures are left as they
+    ''' are.
     ''' </summary>
     Private Sub clearOfferta()
         TextBox86.Text = ""
+        TextBox76.Text = ""
+        TextBox87.Text = ""
         TextBox6.Text = ""
         TextBox7.Text = ""
         TextBox15.Text = ""
@@ -500,16 +502,16 @@ Public Class zGestioneOfferte
         OpenFileDialog1.InitialDirectory = Application.StartupPath
         OpenFileDialog1.Multiselect = False
 
-        ' The dialog result is not checked. After Cancel, FileName keeps its previous value
-        ' ("OpenFileDialog1" the first time), and Load falls back to InitialImage.
-        OpenFileDialog1.ShowDialog()
-        TextBox76.Text = OpenFileDialog1.FileName
+        ' After Cancel the image path is left as it is.
+        If OpenFileDialog1.ShowDialog() = DialogResult.OK Then
+            TextBox76.Text = OpenFileDialog1.FileName
 
-        Try
-            PictureBox1.Load(TextBox76.Text)
-        Catch ex As Exception
-            PictureBox1.Image = PictureBox1.InitialImage
-        End Try
+            Try
+                PictureBox1.Load(TextBox76.Text)
+            Catch ex As Exception
+                PictureBox1.Image = PictureBox1.InitialImage
+            End Try
+        End If
 
 
         OpenFileDialog1.Dispose()
