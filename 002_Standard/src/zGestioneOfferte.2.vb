@@ -228,8 +228,8 @@ Public Class zGestioneOfferte
             objReader.Read()
 
             Try
-                PictureBox1.Load(objReader(21).ToString)
                 TextBox76.Text = objReader(21).ToString
+                PictureBox1.Load(objReader(21).ToString)
             Catch ex As Exception
                 PictureBox1.Image = PictureBox11.InitialImage
             End Try
@@ -267,11 +267,12 @@ Public Class zGestioneOfferte
     End Sub
 
     ''' <summary>
-    ''' Prices reset to "0,00", matching the designer defaults. TextBox76, TextBox87 and PictureBox1
-    ''' are not touched, so the image path, notes and picture carry over.
+    ''' Prices reset to "0,00", matching the designer defaults. PictureBox1 is not touched.
     ''' </summary>
     Private Sub clearOfferta()
         TextBox86.Text = ""
+        TextBox76.Text = ""
+        TextBox87.Text = ""
         TextBox6.Text = ""
         TextBox7.Text = ""
         TextBox15.Text = ""
@@ -522,13 +523,14 @@ Public Class zGestioneOfferte
         OpenFileDialog1.Filter = "File (*.*)|*.*"
         OpenFileDialog1.InitialDirectory = Application.StartupPath
         OpenFileDialog1.Multiselect = False
-        OpenFileDialog1.ShowDialog()
-        TextBox76.Text = OpenFileDialog1.FileName
-        Try
-            PictureBox1.Load(TextBox76.Text)
-        Catch ex As Exception
-            PictureBox1.Image = PictureBox1.InitialImage
-        End Try
+        If OpenFileDialog1.ShowDialog() = DialogResult.OK Then
+            TextBox76.Text = OpenFileDialog1.FileName
+            Try
+                PictureBox1.Load(TextBox76.Text)
+            Catch ex As Exception
+                PictureBox1.Image = PictureBox1.InitialImage
+            End Try
+        End If
 
         OpenFileDialog1.Dispose()
     End Sub
