@@ -29,7 +29,7 @@ Public Class zGestPagamento
         DataGridView1.Rows.Clear()
 
         ' Opening a connection that is already open throws, so it is opened only when closed. An
-        ' error skips the Close below, and this check covers that case on the next call.
+        ' error skips the Close below; Xgest_Error then closes the connection and its reader.
         If objConnection.State = ConnectionState.Closed Then
             objConnection.Open()
         End If
@@ -75,6 +75,7 @@ Public Class zGestPagamento
 ' real error is shown and logged.
 Xgest_Error:
         If Err.Number <> 0 Then
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             ' AppendAllText creates Error.log in the startup folder if it is missing, then appends
             ' one line per error.
@@ -201,21 +202,31 @@ Xgest_Error:
 
         Dim varSQL As Object
 
-        ' Renames every row whose Nome matches the selected one.
-        varSQL = "UPDATE Pagamento SET Nome=@NuovoNome WHERE Nome=@Nome"
+        ' The rename happens only when no other row already has the new name.
+        Dim oldb1 As New MySqlCommand("SELECT count(*) FROM Pagamento WHERE Nome=@Nome", objConnection)
+        oldb1.Parameters.AddWithValue("@Nome", TextBox2.Text)
+        Dim libero As Boolean = (CInt(oldb1.ExecuteScalar) = 0 Or StrComp(TextBox1.Text, TextBox2.Text, CompareMethod.Text) = 0)
+        If libero Then
+            ' Renames every row whose Nome matches the selected one.
+            varSQL = "UPDATE Pagamento SET Nome=@NuovoNome WHERE Nome=@Nome"
 
-        Dim oldb As New MySqlCommand(varSQL, objConnection)
-        oldb.Parameters.AddWithValue("@NuovoNome", TextBox2.Text)
-        oldb.Parameters.AddWithValue("@Nome", TextBox1.Text)
-        Dim Rs As MySqlDataAdapter = oldb.ExecuteScalar
+            Dim oldb As New MySqlCommand(varSQL, objConnection)
+            oldb.Parameters.AddWithValue("@NuovoNome", TextBox2.Text)
+            oldb.Parameters.AddWithValue("@Nome", TextBox1.Text)
+            Dim Rs As MySqlDataAdapter = oldb.ExecuteScalar
+        End If
 
         If objConnection.State = ConnectionState.Open Then
             objConnection.Close()
         End If
 
         ' Shown only when no error occurred, because an error jumps straight to Xgest_Error. 64 is
-        ' the information icon.
-        MsgBox("Il pagamento è stato modificato.", 64)
+        ' the information icon, 48 the exclamation icon.
+        If libero Then
+            MsgBox("Il pagamento è stato modificato.", 64)
+        Else
+            MsgBox("Il pagamento è già presente.", 48)
+        End If
         Button2.Enabled = False
 
 Xgest_Error:
