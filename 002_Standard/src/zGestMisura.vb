@@ -24,9 +24,8 @@ Public Class zGestMisura
 
     End Sub
     Private Sub riempi()
-        ' On error, control jumps straight to error_ and skips the Close below. Each method
-        ' therefore opens only when the state is Closed, so a connection left open is reused
-        ' instead of opened again.
+        ' On error, control jumps straight to error_, which closes the connection and with it any
+        ' reader still open. Each method opens only when the state is Closed.
         On Error GoTo error_ 'abilita gestione errori da questo punto della procedura
         Me.DataGridView1.Rows.Clear()
         Dim quanteTip As Integer
@@ -64,6 +63,7 @@ Public Class zGestMisura
 ' Success also falls through to this label. Err.Number is then 0, so nothing is shown or logged.
 error_:      'se rileva un errore segnala l'errore rilevato. 
         If Err.Number Then
+            If Me.objConnection.State = ConnectionState.Open Then Me.objConnection.Close()
             MsgBox("Unexpected error" + Str(Err.Number) + " in Form " + Me.Name.ToString & vbNewLine & "Contattare il Fornitore del Software per segnalare l'errore.")
             ' Day, month, hour and minute are written without zero padding, so 9:07 is logged as
             ' 9:7. Erl() gives 0 here because the procedure has no numbered lines.
