@@ -39,11 +39,12 @@ Public Class zGestArtIva
         sSQL = "SELECT ARTIVA,Contenuto FROM ARTIVA "
         Dim objCommand As New MySqlCommand(sSQL, objConnection)
         Dim SDR As MySqlDataReader = objCommand.ExecuteReader
-        ' An empty table enables Salva Nuovo here, since there is no row to click.
+        ' An empty table enables Salva Nuovo here once a name is present, since there is no row to
+        ' click.
         If count > 0 Then
             DataGridView1.Rows.Add(count)
         Else
-            Button3.Enabled = True
+            Button3.Enabled = (TextBox2.Text <> "")
         End If
         ' Exactly count records are read, so rows added between the two queries are not listed.
         For contatore As Integer = 0 To count - 1
@@ -57,6 +58,7 @@ Public Class zGestArtIva
         End If
 errh:
         If Err.Number <> 0 Then
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.", vbOKOnly)
             ' Fields are not zero-padded, so 9:07 is written as 9:7.
             Dim path As String = Application.StartupPath & "\Error.log"
