@@ -47,12 +47,12 @@ Public Class zGestArtIva
         Dim objReader As MySqlDataReader
         objReader = objCommand.ExecuteReader
 
-        ' With no articles, "Salva Nuovo" is enabled here. Otherwise it is enabled only when
-        ' TextBox2 has text.
+        ' With no articles, "Salva Nuovo" is enabled here once TextBox2 has text. Otherwise it is
+        ' enabled only when TextBox2 changes.
         If n > 0 Then
             DataGridView1.Rows.Add(n)
         Else
-            Button3.Enabled = True
+            Button3.Enabled = (TextBox2.Text <> "")
         End If
         ' Exactly n rows were pre-added above, so the loop reads one record per row. Only the code
         ' column is shown; the content is fetched again on click.
@@ -68,6 +68,7 @@ Public Class zGestArtIva
 
         ' Se si è verificato un errore visualizza il messaggio
         If Err.Number <> 0 Then
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf _
             & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim path As String = Application.StartupPath & "\Error.log"
