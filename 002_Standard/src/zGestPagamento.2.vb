@@ -27,8 +27,8 @@ Public Class zGestPagamento
 
     Private Sub riempi()
         ' Any runtime error jumps to gestErr, which shows the message and appends one line to
-        ' Error.log in the startup folder. The connection is not closed on that path, so each
-        ' routine opens it only when its State is Closed.
+        ' Error.log in the startup folder. It also closes the connection; each routine opens it
+        ' only when its State is Closed.
         On Error GoTo gestErr
         Dim myNumRecord As Integer
 
@@ -83,6 +83,7 @@ Public Class zGestPagamento
 gestErr:
 
         If Err.Number <> 0 Then
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & _
                                     Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             File.AppendAllText(Application.StartupPath & "\Error.log", DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
@@ -183,16 +184,26 @@ gestErr:
 
         If objConnection.State = ConnectionState.Closed Then objConnection.Open()
 
-        ' Renames every row whose Nome equals the selected name.
-        sqlTesti = "UPDATE Pagamento SET Nome=@NuovoNome WHERE Nome=@Nome"
-        comAggiorna = New MySql.Data.MySqlClient.MySqlCommand(sqlTesti, objConnection)
-        comAggiorna.Parameters.AddWithValue("@NuovoNome", TextBox2.Text)
-        comAggiorna.Parameters.AddWithValue("@Nome", TextBox1.Text)
-        ds = comAggiorna.ExecuteScalar
+        ' The rename happens only when no other row already has the new name.
+        Dim cerca As New MySql.Data.MySqlClient.MySqlCommand("SELECT count(*) FROM Pagamento WHERE Nome=@Nome", objConnection)
+        cerca.Parameters.AddWithValue("@Nome", TextBox2.Text)
+        Dim libero As Boolean = (CInt(cerca.ExecuteScalar) = 0 Or StrComp(TextBox1.Text, TextBox2.Text, CompareMethod.Text) = 0)
+        If libero Then
+            ' Renames every row whose Nome equals the selected name.
+            sqlTesti = "UPDATE Pagamento SET Nome=@NuovoNome WHERE Nome=@Nome"
+            comAggiorna = New MySql.Data.MySqlClient.MySqlCommand(sqlTesti, objConnection)
+            comAggiorna.Parameters.AddWithValue("@NuovoNome", TextBox2.Text)
+            comAggiorna.Parameters.AddWithValue("@Nome", TextBox1.Text)
+            ds = comAggiorna.ExecuteScalar
+        End If
         If objConnection.State = ConnectionState.Open Then objConnection.Close()
 
         ' Shown whenever the UPDATE runs without error, even if no row matched.
-        MsgBox("Il pagamento è stato modificato.", MsgBoxStyle.Information)
+        If libero Then
+            MsgBox("Il pagamento è stato modificato.", MsgBoxStyle.Information)
+        Else
+            MsgBox("Il pagamento è già presente.", MsgBoxStyle.Exclamation)
+        End If
         Button2.Enabled = False
         If Err.Number <> 0 Then
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & _
