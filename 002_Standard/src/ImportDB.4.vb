@@ -431,6 +431,8 @@ Partial Public Class ImportDB
                 ConnessioneERP.Close()
             End If
 
+        Finally
+            ConnessioneERP.Dispose()
         End Try
     End Sub
     ''' <summary>
@@ -496,6 +498,8 @@ Partial Public Class ImportDB
                 ConnessioneERP.Close()
             End If
 
+        Finally
+            ConnessioneERP.Dispose()
         End Try
     End Sub
 
