@@ -15,8 +15,8 @@ Partial Public Class FatturePAFast
 
     Private Sub PrintDocument1_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument1.PrintPage
         ' Resume Next covers only opening the connection and creating the fonts. From the next On
-        ' Error on, any error jumps to NessunaRecordSet, skipping the rest of the page and the
-        ' connection close.
+        ' Error on, any error jumps to NessunaRecordSet, skipping the rest of the page; the
+        ' reader and the connection are closed there.
         On Error Resume Next
         'Dichiarazioni e creazione "ambiente da lavoro"
         Dim CMDPrint As New OleDb.OleDbCommand
@@ -51,7 +51,9 @@ Partial Public Class FatturePAFast
         ' With a logo file present, the seller block prints in 7pt under the image. Without one,
         ' it prints in 11pt bold at the top.
         If File.Exists(LOGO) Then
-            e.Graphics.DrawImage(Image.FromFile(LOGO), 40, 10, 200, 100)
+            Dim ImgLogo As Image = Image.FromFile(LOGO)
+            e.Graphics.DrawImage(ImgLogo, 40, 10, 200, 100)
+            ImgLogo.Dispose()
             Dim Testo As String = rs(1).ToString 'Cliente
             e.Graphics.DrawString(Testo, ArialNormale7, System.Drawing.Brushes.Black, 40, 111)
             Testo = rs(2).ToString & "   N° " & rs(3).ToString 'Sede
@@ -566,6 +568,8 @@ Partial Public Class FatturePAFast
         ' This runs only when the page finished without an error.
         If objConnection.State = ConnectionState.Open Then objConnection.Close()
 NessunaRecordSet:
+        If rs IsNot Nothing AndAlso Not rs.IsClosed Then rs.Close()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
         'Errore Non Gestito - Ultima istruzione in ogni Sub/Function
         If Err.Number <> 0 Then
             ' The handler label is also reached after a normal page. The message and log entry
@@ -576,6 +580,12 @@ NessunaRecordSet:
             File.AppendAllText(Application.StartupPath & "\Error.log", System.DateTime.Now.Day.ToString & "/" & System.DateTime.Now.Month.ToString & "/" & System.DateTime.Now.Year.ToString & " Ora:" & System.DateTime.Now.Hour & ":" & System.DateTime.Now.Minute & " - Error Number: " & Err.Number() & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
         Else
         End If
+        ArialNormale8.Dispose()
+        ArialNormale10.Dispose()
+        ArialGrassetto11.Dispose()
+        ArialNormale10a.Dispose()
+        ArialNormale16.Dispose()
+        ArialNormale7.Dispose()
     End Sub
 
 #End Region
