@@ -403,4 +403,19 @@ Friend Module Programma
         End Using
     End Sub
 
+    ' A timer that answers the folder dialogs with the folder they propose (OK) and the file
+    ' dialogs with the file that file() gives, as a user picks them. The test stops it.
+    Function RispondiDialoghi(ByVal file As Func(Of String)) As Timer
+        Dim timer As New Timer With {.Interval = 200}
+        AddHandler timer.Tick, Sub()
+                                   For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                                       If f.GetType().Name <> "DialogForm" OrElse Not f.Visible Then Continue For
+                                       Dim apri As Button = f.Controls.OfType(Of Button).FirstOrDefault(Function(b) b.Text = "Open")
+                                       RispondiDialogo(f, If(apri Is Nothing, Nothing, file()))
+                                   Next
+                               End Sub
+        timer.Start()
+        Return timer
+    End Function
+
 End Module
