@@ -267,7 +267,7 @@ Partial Public Class zFatturePA
                 'DATI CASSA PREVIDENZA (INARCASSA, ...)
                 If DataGridView5.Item(1, i).Value = NumeroOmaggio Then
                     Tamponee = Tamponee & Senso & "Cassa Previdenziale" & vbCrLf
-                    Tamponee = Tamponee & Senso & Senso & "Tipologia: " & DataGridView5.Item(2, i).Value & TamponeTempEsigibilita & vbCrLf
+                    Tamponee = Tamponee & Senso & Senso & "Tipologia: " & DataGridView5.Item(2, i).Value & vbCrLf
                     Tamponee = Tamponee & Senso & Senso & "Importo: " & DataGridView5.Item(3, i).Value & vbCrLf
                     Tamponee = Tamponee & Senso & Senso & "Aliquota: " & DataGridView5.Item(4, i).Value & vbCrLf
                     ' Zero checks throughout compare text, so only the exact string "0.00" is
@@ -296,7 +296,7 @@ Partial Public Class zFatturePA
             For i = 0 To DataGridView6.RowCount - 1
                 If DataGridView6.Item(1, i).Value = NumeroOmaggio Then
                     If UNO = 0 Then
-                        Tamponee = Tamponee & Senso & "Sconto/Maggiorazione"
+                        Tamponee = Tamponee & Senso & "Sconto/Maggiorazione" & vbCrLf
                     End If
                     UNO = 1
                     ' "SC" is labelled discount; any other type is labelled surcharge.
@@ -513,9 +513,9 @@ Partial Public Class zFatturePA
                             Tamponee = Tamponee & Senso & "Dati SAL" & vbCrLf
                             UNO = 1
                         End If
-                        Tamponee = Tamponee & Senso & Senso & "Riferimento Fase: " & DataGridView12.Item(1, i).Value & vbCrLf
+                        Tamponee = Tamponee & Senso & Senso & "Riferimento Fase: " & DataGridView12.Item(2, i).Value & vbCrLf
+                        Tamponee = Tamponee & vbCrLf
                     End If
-                    Tamponee = Tamponee & vbCrLf
                 Next
             End If
 
@@ -533,8 +533,8 @@ Partial Public Class zFatturePA
                         Tamponee = Tamponee & Senso & Senso & "Numero DDT: " & DataGridView13.Item(3, i).Value & vbCrLf
                         Tamponee = Tamponee & Senso & Senso & "Data DDT: " & DataGridView13.Item(4, i).Value & vbCrLf
                         Tamponee = Tamponee & Senso & Senso & "Riferimento Numero Linea: " & DataGridView13.Item(5, i).Value & vbCrLf
+                        Tamponee = Tamponee & vbCrLf
                     End If
-                    Tamponee = Tamponee & vbCrLf
                 Next
             End If
 
@@ -634,11 +634,13 @@ Partial Public Class zFatturePA
 
             ' Detail lines are matched on the document key. Their column 3 is the line number that
             ' joins article codes, line discounts and management data by those grids' column 2.
+            Dim IntestLinee As Integer = 0
             For ii = 0 To DataGridView2.RowCount - 1 'RIGHE PRT
                 If DataGridView2.Item(1, ii).Value = NumeroOmaggio Then
 
-                    If DataGridView2.RowCount < 2 Then
+                    If IntestLinee = 0 Then
                         Tamponee = Tamponee & "Dati relativi alle linee di dettaglio della fornitura" & vbCrLf
+                        IntestLinee = 1
                     End If
                     Tamponee = Tamponee & Senso & "Nr. Linea: " & DataGridView2.Item(3, ii).Value & vbCrLf
                     Tamponee = Tamponee & Senso & Senso & "Descrizione bene/servizio: " & DataGridView2.Item(5, ii).Value & vbCrLf
@@ -718,7 +720,6 @@ Partial Public Class zFatturePA
                         Tamponee = Tamponee & Senso & Senso & "Riferimento Amministrazione: " & DataGridView2.Item(15, ii).Value & vbCrLf
                     End If
 
-                End If
                 Tamponee = Tamponee & vbCrLf
 
                 'DATI GESTIONALI
@@ -749,12 +750,14 @@ Partial Public Class zFatturePA
                     Next
                 End If
                 UNO = 0
+                End If
             Next
             Tamponee = Tamponee & vbCrLf
 
 
             'CICLO DI CALCOLO PER LA CASSA PREVIDENZIALE
             Dim AliquotaCassaPrev1923 As Double
+            Dim AliqCassa As String = ""
             AliquotaCassaPrev1923 = 0
 
             ' The VAT summary is built by writing each line of this document into
@@ -812,6 +815,7 @@ Partial Public Class zFatturePA
                         For ii = 0 To DataGridView5.RowCount - 1
                             If DataGridView2.Item(1, i).Value = DataGridView5.Item(1, ii).Value Then
                                 AliquotaCassaPrev1923 = DataGridView5.Item(3, ii).Value
+                                AliqCassa = DataGridView5.Item(6, ii).Value.ToString
                             End If
                         Next
                         AliquotaCassaPrev1923 = AliquotaCassaPrev1923 / 100
@@ -912,8 +916,11 @@ Partial Public Class zFatturePA
                             If NumeroConDecimali(RDR3(1)) <> "0.00" Then
                                 Tamponee = Tamponee & Senso & "Arrotondamento: " & NumeroConDecimali(RDR3(1)) & vbCrLf
                             End If
-                            Tamponee = Tamponee & Senso & "Totale imponibile/importo: " & NumeroConDecimali(RDR3(2) + AliquotaCassaPrev1923) & vbCrLf
-                            Tamponee = Tamponee & Senso & "Totale imposta: " & NumeroConDecimali((RDR3(2) + AliquotaCassaPrev1923) / 100 * RDR4(0)) & vbCrLf
+                            ' The fund amount belongs only to the fund's own rate.
+                            Dim CassaRiep As Double = 0
+                            If NumeroConDecimali(RDR4(0)) = AliqCassa Then CassaRiep = AliquotaCassaPrev1923
+                            Tamponee = Tamponee & Senso & "Totale imponibile/importo: " & NumeroConDecimali(RDR3(2) + CassaRiep) & vbCrLf
+                            Tamponee = Tamponee & Senso & "Totale imposta: " & NumeroConDecimali((RDR3(2) + CassaRiep) / 100 * RDR4(0)) & vbCrLf
 
                             'ESIGIBILITA
                             M = "SELECT EsigibilitaIVA,RifNormativa FROM DatiRiepilogoLinee WHERE IVA=?"
@@ -1000,6 +1007,8 @@ Partial Public Class zFatturePA
                                     If RDR13(0) <> "" Then
                                         If (RDR13(0) = "I") Then
                                             TamponeTempEsigibilita = " (esigibilità immediata)"
+                                        ElseIf (RDR13(0) = "S") Then
+                                            TamponeTempEsigibilita = " (scissione dei pagamenti)"
                                         Else
                                             TamponeTempEsigibilita = " (esigibilità differita)"
                                         End If
@@ -1082,7 +1091,7 @@ Partial Public Class zFatturePA
                             Tamponee = Tamponee & Senso & "Codice ufficio postale: " & DataGridView21.Item(9, i).Value & vbCrLf
                         End If
 
-                        If DataGridView21.Item(4, i).Value <> "MP01" Or DataGridView21.Item(4, i).Value <> "MP16" Then
+                        If DataGridView21.Item(4, i).Value <> "MP01" And DataGridView21.Item(4, i).Value <> "MP16" Then
                             Tamponee = Tamponee & Senso & "Cognome quietanza: " & DataGridView21.Item(10, i).Value & vbCrLf
                             Tamponee = Tamponee & Senso & "Nome quietanza: " & DataGridView21.Item(11, i).Value & vbCrLf
                             Tamponee = Tamponee & Senso & "CFquietanza: " & DataGridView21.Item(12, i).Value & vbCrLf
