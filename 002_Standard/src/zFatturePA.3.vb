@@ -338,7 +338,7 @@ Partial Public Class zFatturePA
                 TestoDaVisualizzare &= Prx3 & Prx1 & "<Causale>" & DataGridView1.Item(14, Indice).Value & "</Causale>" & vbCrLf
             End If
             If DataGridView1.Item(15, Indice).Value <> "" Then
-                TestoDaVisualizzare &= Prx1 & Prx2 & Prx1 & "<Art.73>" & vbCrLf
+                TestoDaVisualizzare &= Prx1 & Prx2 & Prx1 & "<Art73>" & DataGridView1.Item(15, Indice).Value & "</Art73>" & vbCrLf
             End If
             TestoDaVisualizzare &= Prx1 & Prx2 & "</DatiGeneraliDocumento>" & vbCrLf
 
@@ -352,17 +352,17 @@ Partial Public Class zFatturePA
                 Dim CodiceCup As String = ""
                 Dim CodiceCig As String = ""
                 For A = 0 To DataGridView7.RowCount - 1
-                    If DataGridView7.Item(1, A).Value = NumeroLinea Then
+                    If DataGridView7.Item(1, A).Value = NumeroLinea And PrimaRigaDocumento(DataGridView7, A) Then
                         TestoDaVisualizzare &= Prx3 & Prx1 & "<DatiOrdineAcquisto>" & vbCrLf
                         IdDocumento = DataGridView7.Item(3, A).Value
                         Data = DataGridView7.Item(4, A).Value
                         NumItem = DataGridView7.Item(5, A).Value
                         CodiceCup = DataGridView7.Item(6, A).Value
                         CodiceCig = DataGridView7.Item(7, A).Value
-                        ' RiferimentoNumeroLinea is collected from every grid row whose column 3
-                        ' equals this document id, without checking the invoice key in column 1.
+                        ' One block per document of this invoice: RiferimentoNumeroLinea is
+                        ' collected from the invoice's rows whose column 3 equals this document id.
                         For B = 0 To DataGridView7.RowCount - 1
-                            If DataGridView7.Item(3, B).Value = IdDocumento Then
+                            If DataGridView7.Item(1, B).Value = NumeroLinea And DataGridView7.Item(3, B).Value = IdDocumento Then
                                 TestoDaVisualizzare &= Prx3 & Prx2 & "<RiferimentoNumeroLinea>" & DataGridView7.Item(2, B).Value & "</RiferimentoNumeroLinea>" & vbCrLf
                             End If
                         Next B
@@ -390,7 +390,7 @@ Partial Public Class zFatturePA
                 Dim CodiceCup As String = ""
                 Dim CodiceCig As String = ""
                 For A = 0 To DataGridView8.RowCount - 1
-                    If DataGridView8.Item(1, A).Value = NumeroLinea Then
+                    If DataGridView8.Item(1, A).Value = NumeroLinea And PrimaRigaDocumento(DataGridView8, A) Then
                         TestoDaVisualizzare &= Prx3 & Prx1 & "<DatiContratto>" & vbCrLf
                         IdDocumento = DataGridView8.Item(3, A).Value
                         Data = DataGridView8.Item(4, A).Value
@@ -398,7 +398,7 @@ Partial Public Class zFatturePA
                         CodiceCup = DataGridView8.Item(6, A).Value
                         CodiceCig = DataGridView8.Item(7, A).Value
                         For B = 0 To DataGridView8.RowCount - 1
-                            If DataGridView8.Item(3, B).Value = IdDocumento Then
+                            If DataGridView8.Item(1, B).Value = NumeroLinea And DataGridView8.Item(3, B).Value = IdDocumento Then
                                 TestoDaVisualizzare &= Prx3 & Prx2 & "<RiferimentoNumeroLinea>" & DataGridView8.Item(2, B).Value & "</RiferimentoNumeroLinea>" & vbCrLf
                             End If
                         Next B
@@ -420,7 +420,7 @@ Partial Public Class zFatturePA
                 Dim CodiceCup As String = ""
                 Dim CodiceCig As String = ""
                 For A = 0 To DataGridView9.RowCount - 1
-                    If DataGridView9.Item(1, A).Value = NumeroLinea Then
+                    If DataGridView9.Item(1, A).Value = NumeroLinea And PrimaRigaDocumento(DataGridView9, A) Then
                         TestoDaVisualizzare &= Prx3 & Prx1 & "<DatiConvenzione>" & vbCrLf
                         IdDocumento = DataGridView9.Item(3, A).Value
                         Data = DataGridView9.Item(4, A).Value
@@ -428,7 +428,7 @@ Partial Public Class zFatturePA
                         CodiceCup = DataGridView9.Item(6, A).Value
                         CodiceCig = DataGridView9.Item(7, A).Value
                         For B = 0 To DataGridView9.RowCount - 1
-                            If DataGridView9.Item(3, B).Value = IdDocumento Then
+                            If DataGridView9.Item(1, B).Value = NumeroLinea And DataGridView9.Item(3, B).Value = IdDocumento Then
                                 TestoDaVisualizzare &= Prx3 & Prx2 & "<RiferimentoNumeroLinea>" & DataGridView9.Item(2, B).Value & "</RiferimentoNumeroLinea>" & vbCrLf
                             End If
                         Next B
@@ -450,7 +450,7 @@ Partial Public Class zFatturePA
                 Dim CodiceCup As String = ""
                 Dim CodiceCig As String = ""
                 For A = 0 To DataGridView10.RowCount - 1
-                    If DataGridView10.Item(1, A).Value = NumeroLinea Then
+                    If DataGridView10.Item(1, A).Value = NumeroLinea And PrimaRigaDocumento(DataGridView10, A) Then
                         TestoDaVisualizzare &= Prx3 & Prx1 & "<DatiRicezione>" & vbCrLf
                         IdDocumento = DataGridView10.Item(3, A).Value
                         Data = DataGridView10.Item(4, A).Value
@@ -458,7 +458,7 @@ Partial Public Class zFatturePA
                         CodiceCup = DataGridView10.Item(6, A).Value
                         CodiceCig = DataGridView10.Item(7, A).Value
                         For B = 0 To DataGridView10.RowCount - 1
-                            If DataGridView10.Item(3, B).Value = IdDocumento Then
+                            If DataGridView10.Item(1, B).Value = NumeroLinea And DataGridView10.Item(3, B).Value = IdDocumento Then
                                 TestoDaVisualizzare &= Prx3 & Prx2 & "<RiferimentoNumeroLinea>" & DataGridView10.Item(2, B).Value & "</RiferimentoNumeroLinea>" & vbCrLf
                             End If
                         Next B
@@ -480,7 +480,7 @@ Partial Public Class zFatturePA
                 Dim CodiceCup As String = ""
                 Dim CodiceCig As String = ""
                 For A = 0 To DataGridView11.RowCount - 1
-                    If DataGridView11.Item(1, A).Value = NumeroLinea Then
+                    If DataGridView11.Item(1, A).Value = NumeroLinea And PrimaRigaDocumento(DataGridView11, A) Then
                         TestoDaVisualizzare &= Prx3 & Prx1 & "<DatiFattureCollegate>" & vbCrLf
                         IdDocumento = DataGridView11.Item(3, A).Value
                         Data = DataGridView11.Item(4, A).Value
@@ -488,7 +488,7 @@ Partial Public Class zFatturePA
                         CodiceCup = DataGridView11.Item(6, A).Value
                         CodiceCig = DataGridView11.Item(7, A).Value
                         For B = 0 To DataGridView11.RowCount - 1
-                            If DataGridView11.Item(3, B).Value = IdDocumento Then
+                            If DataGridView11.Item(1, B).Value = NumeroLinea And DataGridView11.Item(3, B).Value = IdDocumento Then
                                 TestoDaVisualizzare &= Prx3 & Prx2 & "<RiferimentoNumeroLinea>" & DataGridView11.Item(2, B).Value & "</RiferimentoNumeroLinea>" & vbCrLf
                             End If
                         Next B
@@ -506,7 +506,7 @@ Partial Public Class zFatturePA
                 For A = 0 To DataGridView12.RowCount - 1
                     If DataGridView12.Item(1, A).Value = NumeroLinea Then
                         TestoDaVisualizzare &= Prx3 & Prx1 & "<DatiSAL>" & vbCrLf
-                        TestoDaVisualizzare &= Prx3 & Prx2 & "<RiferimentoFase>" & DataGridView12.Item(1, A).Value & "</RiferimentoFase>" & vbCrLf
+                        TestoDaVisualizzare &= Prx3 & Prx2 & "<RiferimentoFase>" & DataGridView12.Item(2, A).Value & "</RiferimentoFase>" & vbCrLf
                         TestoDaVisualizzare &= Prx3 & Prx1 & "</DatiSAL>" & vbCrLf
                     End If
                 Next A
@@ -636,7 +636,7 @@ Partial Public Class zFatturePA
                 If DataGridView2.Item(1, A).Value = NumeroLinea Then
                     TestoDaVisualizzare &= Prx3 & "<DettaglioLinee>" & vbCrLf
                     TestoDaVisualizzare &= Prx3 & Prx1 & "<NumeroLinea>" & DataGridView2.Item(3, A).Value & "</NumeroLinea>" & vbCrLf
-                    TestoDaVisualizzare &= Prx3 & Prx1 & "<Descrizione>" & DataGridView2.Item(5, A).Value & "</Descrizione>" & vbCrLf
+                    TestoDaVisualizzare &= Prx3 & Prx1 & "<Descrizione>" & ("" & DataGridView2.Item(5, A).Value).Replace("&", "&amp;").Replace("<", "&lt;").Replace(">", "&gt;") & "</Descrizione>" & vbCrLf
 
                     For B = 0 To DataGridView3.RowCount - 1
                         If DataGridView3.Item(1, B).Value = NumeroLinea And DataGridView3.Item(2, B).Value = DataGridView2.Item(3, A).Value Then
@@ -725,6 +725,7 @@ Partial Public Class zFatturePA
 
             ' Reset per invoice so a fund amount from the previous body does not carry over.
             ValoreDouble = 0.0
+            Dim AliqCassa As String = ""
 
             ' The summary goes through the DatiRiepilogoLinee table. It is emptied first, then
             ' filled with one row per detail line of this invoice, then grouped by rate, so each
@@ -768,6 +769,7 @@ Partial Public Class zFatturePA
                         For B = 0 To DataGridView5.RowCount - 1
                             If DataGridView2.Item(1, I2).Value = DataGridView5.Item(1, B).Value Then
                                 ValoreDouble = DataGridView5.Item(3, B).Value
+                                AliqCassa = Convert.ToString(DataGridView5.Item(6, B).Value)
                             End If
                         Next B
 
@@ -885,8 +887,10 @@ Partial Public Class zFatturePA
                             End If
                             TestoDaVisualizzare &= Prx3 & Prx1 & "<ImponibileImporto>" & NumeroConDecimali(Dr2(2)) & "</ImponibileImporto>" & vbCrLf
                             ' The summed tax is reduced by the fund share derived from
-                            ' ValoreDouble; see its scaling above.
-                            TestoDaVisualizzare &= Prx3 & Prx1 & "<Imposta>" & NumeroConDecimali(Dr2(3) - (ValoreDouble / 100 * Dr1(0))) & "</Imposta>" & vbCrLf
+                            ' ValoreDouble, at the fund's own rate only; see its scaling above.
+                            Dim QuotaCassa As Double = 0
+                            If Val(AliqCassa) = Dr1(0) Then QuotaCassa = ValoreDouble
+                            TestoDaVisualizzare &= Prx3 & Prx1 & "<Imposta>" & NumeroConDecimali(Dr2(3) - (QuotaCassa / 100 * Dr1(0))) & "</Imposta>" & vbCrLf
 
                             ' Only the first row read for this rate supplies EsigibilitaIVA and
                             ' RiferimentoNormativo. Differing values on other rows with the same
@@ -1108,5 +1112,14 @@ Partial Public Class zFatturePA
         ' The text is only handed to VARTextbox172 for review; nothing is saved here.
         VARTextbox172 = TestoDaVisualizzare
     End Sub
+
+    Private Function PrimaRigaDocumento(ByVal Griglia As DataGridView, ByVal Riga As Integer) As Boolean
+        For k As Integer = 0 To Riga - 1
+            If Griglia.Item(1, k).Value = Griglia.Item(1, Riga).Value And Griglia.Item(3, k).Value = Griglia.Item(3, Riga).Value Then
+                Return False
+            End If
+        Next
+        Return True
+    End Function
 
 End Class
