@@ -371,6 +371,7 @@ Partial Public Class zFatturePA
         ' its 1-based position.
         DataGridView4.Rows.Add(1)
         numerofattura()
+        TextBox75.Text = CInt(TextBox75.Text) + DataGridView4.RowCount - 1
         DataGridView4(0, DataGridView4.RowCount - 1).Value = DataGridView4.RowCount
         DataGridView4(1, DataGridView4.RowCount - 1).Value = DataGridView4.RowCount
         ' Column 2 joins the number with TextBox339. TextBox339 is refreshed from ComboBox66 only
@@ -468,16 +469,18 @@ Partial Public Class zFatturePA
                 Else
 
                     If DataGridView4.RowCount > DataGridView4.CurrentRow.Index Then
-                        For i = DataGridView4.RowCount To DataGridView4.RowCount - 1
-                            DataGridView4(1, i).Value = DataGridView4(1, i).Value - 1
-                            DataGridView4(2, i).Value = DataGridView4(2, i).Value - 1
+                        ' Only the numbers move down: column 1 stays the key that the other
+                        ' grids keep for each invoice. The number keeps its series letters.
+                        For i = DataGridView4.CurrentRow.Index + 1 To DataGridView4.RowCount - 1
+                            Dim Numero As Integer = Val(DataGridView4(2, i).Value)
+                            DataGridView4(2, i).Value = Numero - 1 & Mid(DataGridView4(2, i).Value, Len(CStr(Numero)) + 1)
                         Next
                     End If
                     If ComboBox24.Text <> DataGridView4(1, DataGridView4.CurrentRow.Index).Value Then
                         SelezionaPrima = ComboBox24.Text
                         ComboBox24.Items.Clear()
                         For SelezionePrima = 0 To DataGridView4.RowCount - 1
-                            ComboBox24.Items.Add(DataGridView4(1, SelezionePrima).Value)
+                            If SelezionePrima <> DataGridView4.CurrentRow.Index Then ComboBox24.Items.Add(DataGridView4(1, SelezionePrima).Value)
                         Next
                         ComboBox24.SelectedItem = SelezionaPrima
 
@@ -488,12 +491,12 @@ Partial Public Class zFatturePA
                         ComboBox24.Items.Clear()
 
                         For SelezionaDopo2 = 0 To DataGridView4.RowCount - 1
-                            ComboBox24.Items.Add(DataGridView4(1, SelezionaDopo2).Value)
+                            If SelezionaDopo2 <> DataGridView4.CurrentRow.Index Then ComboBox24.Items.Add(DataGridView4(1, SelezionaDopo2).Value)
                         Next
                         ' As in single-invoice mode, emptying TextBox41 first lets the new
                         ' selection through without the prompt.
                         TextBox41.Text = ""
-                        ComboBox24.SelectedIndex = ComboBox24.SelectionStart
+                        If ComboBox24.Items.Count > 0 Then ComboBox24.SelectedIndex = ComboBox24.SelectionStart
                     End If
                     DataGridView4.Rows.RemoveAt(DataGridView4.CurrentRow.Index)
 
@@ -700,7 +703,7 @@ Partial Public Class zFatturePA
     ''' <summary>
     ''' This field is formatted when the mouse pointer leaves it, not when it loses focus.
     ''' </summary>
-    Private Sub TextBox90_MouseLeave(sender As Object, e As System.EventArgs) Handles TextBox90.MouseLeave
+    Private Sub TextBox90_MouseLeave(sender As Object, e As System.EventArgs) Handles TextBox90.Leave
         TextBox90.Text = NumeroConDecimali(TextBox90.Text)
     End Sub
 
