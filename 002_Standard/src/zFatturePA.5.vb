@@ -127,7 +127,7 @@ Partial Public Class zFatturePA
     ''' button are ignored.
     ''' </summary>
     Private Sub DataGridView1_CellMouseDown(sender As Object, e As DataGridViewCellMouseEventArgs) Handles DataGridView1.CellMouseDown
-        If e.Button = MouseButtons.Right Then
+        If e.Button = MouseButtons.Right AndAlso DataGridView1.CurrentRow IsNot Nothing Then
             If MsgBox("ATTENZIONE!!!" & vbCrLf & "Eliminare i Dati generali della fattura ID=" & DataGridView1.Item(1, DataGridView1.CurrentRow.Index).Value & "?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                 DataGridView1.Rows.RemoveAt(DataGridView1.CurrentRow.Index)
             End If
@@ -216,7 +216,7 @@ Partial Public Class zFatturePA
     End Sub
 
     Private Sub DataGridView6_CellMouseDown(sender As Object, e As DataGridViewCellMouseEventArgs) Handles DataGridView6.CellMouseDown
-        If e.Button = MouseButtons.Right Then
+        If e.Button = MouseButtons.Right AndAlso DataGridView6.CurrentRow IsNot Nothing Then
             If MsgBox("ATTENZIONE!!!" & vbCrLf & "Eliminare lo Sconto/Maggiorazione dei Dati Generali ID_Riga " & DataGridView6.Item(0, DataGridView6.CurrentRow.Index).Value & "?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                 DataGridView6.Rows.RemoveAt(DataGridView6.CurrentRow.Index)
             End If
@@ -272,7 +272,7 @@ Partial Public Class zFatturePA
     End Sub
 
     Private Sub DataGridView5_CellMouseDown(sender As Object, e As DataGridViewCellMouseEventArgs) Handles DataGridView5.CellMouseDown
-        If e.Button = MouseButtons.Right Then
+        If e.Button = MouseButtons.Right AndAlso DataGridView5.CurrentRow IsNot Nothing Then
             If MsgBox("ATTENZIONE!!!" & vbCrLf & "Eliminare la Cassa Previdenziale ID_Riga " & DataGridView5.Item(0, DataGridView5.CurrentRow.Index).Value & "?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                 DataGridView5.Rows.RemoveAt(DataGridView5.CurrentRow.Index)
             End If
@@ -473,7 +473,7 @@ Partial Public Class zFatturePA
     End Sub
 
     Private Sub DataGridView2_CellMouseDown(sender As Object, e As DataGridViewCellMouseEventArgs) Handles DataGridView2.CellMouseDown
-        If e.Button = MouseButtons.Right Then
+        If e.Button = MouseButtons.Right AndAlso DataGridView2.CurrentRow IsNot Nothing Then
             If MsgBox("ATTENZIONE!!!" & vbCrLf & "Eliminare i Dettagli Linea ID_Riga " & DataGridView2.Item(0, DataGridView2.CurrentRow.Index).Value & "?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                 DataGridView2.Rows.RemoveAt(DataGridView2.CurrentRow.Index)
                 ' Dopo aver eliminato un dettaglio, lo ID_Linea viene reinizializzato
@@ -575,7 +575,7 @@ Partial Public Class zFatturePA
     End Sub
 
     Private Sub DataGridView3_CellMouseDown(sender As Object, e As DataGridViewCellMouseEventArgs) Handles DataGridView3.CellMouseDown
-        If e.Button = MouseButtons.Right Then
+        If e.Button = MouseButtons.Right AndAlso DataGridView3.CurrentRow IsNot Nothing Then
             If MsgBox("ATTENZIONE!!!" & vbCrLf & "Eliminare il Codice Articolo ID_Riga " & DataGridView3.Item(0, DataGridView3.CurrentRow.Index).Value & "?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                 DataGridView3.Rows.RemoveAt(DataGridView3.CurrentRow.Index)
             End If
