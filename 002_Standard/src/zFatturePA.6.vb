@@ -161,7 +161,7 @@ Partial Public Class zFatturePA
         Exit Sub
     End Sub
     Private Sub DataGridView12_CellMouseDown(sender As Object, e As DataGridViewCellMouseEventArgs) Handles DataGridView12.CellMouseDown
-        If e.Button = Windows.Forms.MouseButtons.Right Then
+        If e.Button = Windows.Forms.MouseButtons.Right AndAlso DataGridView12.CurrentRow IsNot Nothing Then
             ' The row removed is CurrentRow, which right-click does not move. It can differ from
             ' the row under the pointer.
             If MsgBox("ATTENZIONE!!!" + vbCrLf + "Eliminare Dati SAL ID_Riga " & Me.DataGridView12.Item(0, Me.DataGridView12.CurrentRow.Index).Value & "?", MsgBoxStyle.YesNo) = vbYes Then
@@ -228,14 +228,14 @@ Partial Public Class zFatturePA
         Exit Sub
     End Sub
     Private Sub DataGridView19_CellMouseDown(sender As Object, e As DataGridViewCellMouseEventArgs) Handles DataGridView19.CellMouseDown
-        If e.Button = Windows.Forms.MouseButtons.Right Then
+        If e.Button = Windows.Forms.MouseButtons.Right AndAlso DataGridView19.CurrentRow IsNot Nothing Then
             If MsgBox("ATTENZIONE!!!" + vbCrLf + "Eliminare Dati Veicoli ID_Riga " & Me.DataGridView19.Item(0, Me.DataGridView19.CurrentRow.Index).Value & "?", MsgBoxStyle.YesNo) = vbYes Then
                 DataGridView19.Rows.RemoveAt(Me.DataGridView19.CurrentRow.Index)
             End If
         End If
     End Sub
     Private Sub DataGridView13_CellMouseDown(sender As Object, e As DataGridViewCellMouseEventArgs) Handles DataGridView13.CellMouseDown
-        If e.Button = Windows.Forms.MouseButtons.Right Then
+        If e.Button = Windows.Forms.MouseButtons.Right AndAlso DataGridView13.CurrentRow IsNot Nothing Then
             ' Removing a DDT does not remove carrier rows that already refer to its number. Only
             ' the DDT list is refreshed.
             If MsgBox("ATTENZIONE!!!" + vbCrLf + "Eliminare il DDT ID_Riga " & Me.DataGridView13.Item(0, Me.DataGridView13.CurrentRow.Index).Value & "?", MsgBoxStyle.YesNo) = vbYes Then
