@@ -79,18 +79,17 @@ Partial Public Class zFatturePA
                 ResetDatiPagamento()
             Else
                 If MsgBox("I Dati della Fattura Principale della fattura " & TextBox41.Text & " risultano già inseriti." & Chr(13) & Chr(10) & "Sovrascrivere i dati?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
+                    ' Only this overwrite path checks TextBox197 and TextBox198, before the old
+                    ' rows are removed, so on failure the earlier rows for this invoice stay.
+                    If VerificaDatiPagamento() = False Then
+                        MsgBox("Attenzione! I dati non sono corretti, controllare e riprovare.", MsgBoxStyle.Exclamation)
+                        Exit Sub
+                    End If
                     For i = DataGridView21.RowCount - 1 To 0 Step -1
                         If DataGridView21.Item(1, i).Value = TextBox41.Text Then
                             DataGridView21.Rows.RemoveAt(i)
                         End If
                     Next
-                    ' Only this overwrite path checks TextBox197 and TextBox198, and it runs after
-                    ' the old rows are removed. On failure the earlier rows for this invoice are
-                    ' already gone.
-                    If VerificaDatiPagamento() = False Then
-                        MsgBox("Attenzione! I dati non sono corretti, controllare e riprovare.", MsgBoxStyle.Exclamation)
-                        Exit Sub
-                    End If
                     InserisciDatiPagamento()
                     ResetDatiPagamento()
                 End If
@@ -295,7 +294,7 @@ Partial Public Class zFatturePA
         writer.Close()
     End Sub
     Public Sub EncodeFile(ByVal srcFile As String, ByVal destfile As String)
-        Dim fs As New IO.FileStream(srcFile, IO.FileMode.Open)
+        Dim fs As New IO.FileStream(srcFile, IO.FileMode.Open, IO.FileAccess.Read)
         ' The upper bound is Length - 1, so an empty file gives an empty array and an empty
         ' string.
         Dim byData(fs.Length - 1) As Byte
@@ -355,7 +354,7 @@ Partial Public Class zFatturePA
 
 
     Private Sub DataGridView21_CellMouseDown(sender As Object, e As DataGridViewCellMouseEventArgs) Handles DataGridView21.CellMouseDown
-        If e.Button = Windows.Forms.MouseButtons.Right Then
+        If e.Button = Windows.Forms.MouseButtons.Right AndAlso DataGridView21.CurrentRow IsNot Nothing Then
             If MsgBox("ATTENZIONE!!!" & Chr(13) & Chr(10) & "Eliminare Dati Pagamento ID_Riga " & DataGridView21.Item(0, DataGridView21.CurrentRow.Index).Value & "?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                 DataGridView21.Rows.RemoveAt(DataGridView21.CurrentRow.Index)
             End If
@@ -363,7 +362,7 @@ Partial Public Class zFatturePA
     End Sub
 
     Private Sub DataGridView22_CellMouseDown(sender As Object, e As DataGridViewCellMouseEventArgs) Handles DataGridView22.CellMouseDown
-        If e.Button = Windows.Forms.MouseButtons.Right Then
+        If e.Button = Windows.Forms.MouseButtons.Right AndAlso DataGridView22.CurrentRow IsNot Nothing Then
             If MsgBox("ATTENZIONE!!!" & Chr(13) & Chr(10) & "Eliminare Allegato ID_Riga " & DataGridView22.Item(0, DataGridView22.CurrentRow.Index).Value & "?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                 DataGridView22.Rows.RemoveAt(DataGridView22.CurrentRow.Index)
             End If
@@ -505,6 +504,7 @@ Partial Public Class zFatturePA
                         SbloccaFattureOnline()
                     End If
                     Me.Close()
+                    objConnection.Close()
                     Exit Sub
                 Else
                     'SALVA DATASET
@@ -513,6 +513,7 @@ Partial Public Class zFatturePA
                     SalvaFtPA()
                 End If
             Else
+                objConnection.Close()
                 Exit Sub
             End If
             'DOC NON ESISTE (QUINDI é UN NUOVO DOC)
@@ -532,6 +533,7 @@ Partial Public Class zFatturePA
                         SbloccaFattureOnline()
                     End If
                     Me.Close()
+                    objConnection.Close()
                     Exit Sub
                 Else
                     'SALVA DATASET
@@ -540,6 +542,7 @@ Partial Public Class zFatturePA
                     SalvaFtPA()
                 End If
             Else
+                objConnection.Close()
                 Exit Sub
             End If
         End If
