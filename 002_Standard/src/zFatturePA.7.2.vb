@@ -44,7 +44,7 @@ Partial Public Class zFatturePA
     End Sub
 
     Private Sub DataGridView16_CellMouseDown(sender As Object, e As DataGridViewCellMouseEventArgs) Handles DataGridView16.CellMouseDown
-        If e.Button = MouseButtons.Right Then
+        If e.Button = MouseButtons.Right AndAlso DataGridView16.CurrentRow IsNot Nothing Then
             If MsgBox("ATTENZIONE!!!" & vbNewLine &
                       "Eliminare lo Sconto/Maggiorazione del dettaglio di linea ID_Riga " & DataGridView16.Item(0, DataGridView16.CurrentRow.Index).Value & "?",
                        MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
@@ -360,7 +360,7 @@ Partial Public Class zFatturePA
     End Sub
 
     Private Sub DataGridView18_CellMouseDown(sender As Object, e As DataGridViewCellMouseEventArgs) Handles DataGridView18.CellMouseDown
-        If e.Button = MouseButtons.Right Then
+        If e.Button = MouseButtons.Right AndAlso DataGridView18.CurrentRow IsNot Nothing Then
             If MsgBox("ATTENZIONE!!!" & vbNewLine &
                       "Eliminare Altri Dati Gentionali ID_Riga " & DataGridView18.Item(0, DataGridView18.CurrentRow.Index).Value & "?",
                        MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
@@ -462,7 +462,7 @@ Partial Public Class zFatturePA
     End Sub
 
     Private Sub DataGridView7_CellMouseDown(sender As Object, e As DataGridViewCellMouseEventArgs) Handles DataGridView7.CellMouseDown
-        If e.Button = MouseButtons.Right Then
+        If e.Button = MouseButtons.Right AndAlso DataGridView7.CurrentRow IsNot Nothing Then
             If MsgBox("ATTENZIONE!!!" & vbNewLine &
                       "Eliminare Dati Ordine Acquisto ID_Riga " & DataGridView7.Item(0, DataGridView7.CurrentRow.Index).Value & "?",
                        MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
@@ -473,7 +473,7 @@ Partial Public Class zFatturePA
     End Sub
 
     Private Sub DataGridView8_CellMouseDown(sender As Object, e As DataGridViewCellMouseEventArgs) Handles DataGridView8.CellMouseDown
-        If e.Button = MouseButtons.Right Then
+        If e.Button = MouseButtons.Right AndAlso DataGridView8.CurrentRow IsNot Nothing Then
             If MsgBox("ATTENZIONE!!!" & vbNewLine &
                       "Eliminare Dati Contratto ID_Riga " & DataGridView8.Item(0, DataGridView8.CurrentRow.Index).Value & "?",
                        MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
@@ -484,7 +484,7 @@ Partial Public Class zFatturePA
     End Sub
 
     Private Sub DataGridView9_CellMouseDown(sender As Object, e As DataGridViewCellMouseEventArgs) Handles DataGridView9.CellMouseDown
-        If e.Button = MouseButtons.Right Then
+        If e.Button = MouseButtons.Right AndAlso DataGridView9.CurrentRow IsNot Nothing Then
             If MsgBox("ATTENZIONE!!!" & vbNewLine &
                       "Eliminare Dati Convenzione ID_Riga " & DataGridView9.Item(0, DataGridView9.CurrentRow.Index).Value & "?",
                        MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
@@ -495,7 +495,7 @@ Partial Public Class zFatturePA
     End Sub
 
     Private Sub DataGridView10_CellMouseDown(sender As Object, e As DataGridViewCellMouseEventArgs) Handles DataGridView10.CellMouseDown
-        If e.Button = MouseButtons.Right Then
+        If e.Button = MouseButtons.Right AndAlso DataGridView10.CurrentRow IsNot Nothing Then
             If MsgBox("ATTENZIONE!!!" & vbNewLine &
                       "Eliminare Dati Ricezione ID_Riga " & DataGridView10.Item(0, DataGridView10.CurrentRow.Index).Value & "?",
                        MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
@@ -506,7 +506,7 @@ Partial Public Class zFatturePA
     End Sub
 
     Private Sub DataGridView11_CellMouseDown(sender As Object, e As DataGridViewCellMouseEventArgs) Handles DataGridView11.CellMouseDown
-        If e.Button = MouseButtons.Right Then
+        If e.Button = MouseButtons.Right AndAlso DataGridView11.CurrentRow IsNot Nothing Then
             If MsgBox("ATTENZIONE!!!" & vbNewLine &
                       "Eliminare Dati Fatture Collegate ID_Riga " & DataGridView11.Item(0, DataGridView11.CurrentRow.Index).Value & "?",
                        MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
