@@ -165,7 +165,7 @@ Partial Public Class VisualFattura
             prova &= Space & Space & Space & "<DettaglioLinee>" & vbCrLf
             ' NumeroLinea counts from 1, while grid rows count from 0.
             prova &= Space & Space & Space & Space & "<NumeroLinea>" & Int(i + 1).ToString & "</NumeroLinea>" & vbCrLf
-            prova &= Space & Space & Space & Space & "<Descrizione>" & DataGridView1.Item(3, i).Value & "</Descrizione>" & vbCrLf
+            prova &= Space & Space & Space & Space & "<Descrizione>" & ("" & DataGridView1.Item(3, i).Value).Replace("&", "&amp;").Replace("<", "&lt;").Replace(">", "&gt;") & "</Descrizione>" & vbCrLf
             ' The XML needs a dot as the decimal separator, so commas in the quantity are
             ' replaced.
             prova &= Space & Space & Space & Space & "<Quantita>" & DataGridView1.Item(1, i).Value.Replace(",", ".") & "</Quantita>" & vbCrLf 'l'ho messa nel codice su VB
