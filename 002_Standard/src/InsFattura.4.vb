@@ -90,6 +90,9 @@ Partial Public Class InsFattura
         End If
         Exit Sub
 ErrorHandler:
+        If objConnection.State <> ConnectionState.Closed Then
+            objConnection.Close()
+        End If
         ' On any error the user sees the number, and a line with date, time, number and
         ' description is appended to Error.log in the startup folder.
         If Err.Number <> Nothing Then
@@ -134,6 +137,9 @@ ErrorHandler:
         End If
         Exit Sub
 ErrorHandler:
+        If objConnection.State <> ConnectionState.Closed Then
+            objConnection.Close()
+        End If
         If Err.Number <> Nothing Then
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString _
                 & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
@@ -312,7 +318,7 @@ ErrorHandler:
         End If
         ' Button9 is enabled for values above 0 and up to 100, the upper bound being written as
         ' 100.01.
-        If CDbl(TextBox14.Text) > 0 And CDbl(TextBox14.Text) < 100.01 Then
+        If totalemerce > 0 And totalemerce < 100.01 Then
             Button9.Enabled = True
         Else
             Button9.Enabled = False
@@ -324,8 +330,8 @@ ErrorHandler:
         Dim totale As Double
         On Error Resume Next
         totalemerce = CDbl(TextBox14.Text)
-        ' Here TextBox14 is compared with the price alone, without multiplying by the quantity.
-        totale = CDbl(TextBox12.Text)
+        ' Here TextBox14 is compared with the price multiplied by the quantity.
+        totale = CDbl(TextBox12.Text) * 1 * CDbl(TextBox10.Text)
         If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" Then
             If totalemerce <= totale Or totale < 0 Then
                 Button5.Enabled = True
