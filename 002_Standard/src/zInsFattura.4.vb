@@ -103,6 +103,7 @@ Partial Public Class zInsFattura
 
         Exit Sub
 Gestione_Errore:
+        If objConnection.State <> ConnectionState.Closed Then objConnection.Close()
         If Err.Number <> 0 Then
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim logfilepath As String = Application.StartupPath & "\Error.log"
@@ -151,6 +152,7 @@ Gestione_Errore:
 
         Exit Sub
 Gestione_Errore:
+        If objConnection.State <> ConnectionState.Closed Then objConnection.Close()
         If Err.Number <> 0 Then
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim logfilepath As String = Application.StartupPath & "\Error.log"
@@ -356,8 +358,8 @@ Gestione_Errore:
         Dim listino As Double
         Dim netto As Double
         listino = TextBox14.Text
-        ' Here netto is TextBox12 alone, not multiplied by the quantity in TextBox10.
-        netto = TextBox12.Text
+        ' Here too netto is TextBox12 multiplied by the quantity in TextBox10.
+        netto = TextBox12.Text * 1.0 * TextBox10.Text
 
         If (TextBox10.Text <> "") And (TextBox11.Text <> "") And (TextBox12.Text <> "") And (TextBox14.Text <> "") And (ComboBox2.Text <> "") And (ComboBox3.Text <> "") And ((listino <= netto) Or (netto < 0.0)) Then
             Button5.Enabled = True
