@@ -228,6 +228,7 @@ Partial Public Class InsFattura
             'Cliente Friend Compila Percorso Automatico
             MySQL = "SELECT * FROM Anagrafica WHERE ID=" & ID & ""
             Mycommand2 = New OleDbCommand(MySQL, Me.objConnection)
+            Mydatareader1.Close()
             Mydatareader1 = Mycommand2.ExecuteReader
             Mydatareader1.Read()
 
