@@ -34,23 +34,25 @@ Partial Public Class InsFattura
         Dim conta_per As Integer
         'selezione e stampa della testata della fattura da uno o più righe
         Dim stringa As String
+        Dim testo As String
         stringa = "Select * FROM DatiFatture"
         Dim comando As New OleDb.OleDbCommand(stringa, objConnection)
         Dim ObjRegTes As OleDb.OleDbDataReader
         ObjRegTes = comando.ExecuteReader()
+        Try
         ' Only the first row of DatiFatture is used. Fields are read by column position, so
         ' changing the table's column order shifts every header line.
         ObjRegTes.Read()
         Dim ImgInt As String
         ' Column 10 is a path to a logo file. If the file exists, the header prints in small type
         ' under the image. Otherwise it prints text only, in a larger font.
-        ImgInt = ObjRegTes(10)
+        ImgInt = ObjRegTes(10).ToString
 
-        Dim testo As String
         If File.Exists(ImgInt) Then
             Dim ImgInt1 As System.Drawing.Image
             ImgInt1 = System.Drawing.Image.FromFile(ImgInt)
             e.Graphics.DrawImage(ImgInt1, 40, 10, 200, 100)
+            ImgInt1.Dispose()
             testo = ObjRegTes(1).ToString
             e.Graphics.DrawString(testo, Font7, Brushes.Black, 40, 111)
             testo = ObjRegTes(2).ToString & "   N° " & ObjRegTes(3).ToString
@@ -98,7 +100,9 @@ Partial Public Class InsFattura
         End If
         ' The reader must be closed before the shared connection can be used again or closed at
         ' the end.
-        ObjRegTes.Close()
+        Finally
+            ObjRegTes.Close()
+        End Try
         ' On Error GoTo L0
 
         testo = TextBox20.Text & " " & TextBox19.Text & " " & TextBox21.Text
@@ -636,6 +640,12 @@ Partial Public Class InsFattura
             e.HasMorePages = True
             NumPagParziale = NumPagParziale + 1
         End If
+        font8.Dispose()
+        font10.Dispose()
+        font11.Dispose()
+        font10N.Dispose()
+        font16.Dispose()
+        Font7.Dispose()
         If objConnection.State = ConnectionState.Open Then
             objConnection.Close()
         End If
