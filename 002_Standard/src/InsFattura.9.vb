@@ -57,7 +57,9 @@ Partial Public Class InsFattura
         ' With a logo, the company data is drawn small under the image. Without one, it is drawn
         ' in 11 pt from the top of the page.
         If System.IO.File.Exists(strPath) Then
-            e.Graphics.DrawImage(Image.FromFile(strPath), 40, 10, 200, 100)
+            Dim logo As Image = Image.FromFile(strPath)
+            e.Graphics.DrawImage(logo, 40, 10, 200, 100)
+            logo.Dispose()
             stringa = ObjRead.Item(1).ToString
             e.Graphics.DrawString(stringa, info, Brushes.Black, 40, 111)
             stringa = ObjRead.Item(2).ToString & "   N° " & ObjRead.Item(3).ToString
@@ -156,8 +158,6 @@ Partial Public Class InsFattura
             ' From 2013 on, the number is right-aligned at 5 px per character.
             e.Graphics.DrawString(stringa, font10, Brushes.Black, 210 - (stringa.Length * 5), 175)
         End If
-
-        e.Graphics.DrawString(stringa, font10, Brushes.Black, 210 - (stringa.Length * 5), 175)
 
 
         stringa = TextBox2.Text
@@ -559,6 +559,13 @@ Partial Public Class InsFattura
 L0:
         ' L0 is also reached on normal completion. Err.Number is then 0 and nothing is shown.
         If Not Err.Number = 0 Then
+            STARTC = 0
+            ENDC = 0
+            NumPagParziale = 1
+            NumeroRighe = DataGridView1.Rows.Count
+            NumPagine = Int(1 + ((DataGridView1.Rows.Count / 20) - 0.01))
+            RIGHEfatte = 0
+            RigaI = 0
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             ' Appends date, time, error number and description to Error.log in the program folder.
             File.AppendAllText(String.Concat(Application.StartupPath, "\Error.log"), System.DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
