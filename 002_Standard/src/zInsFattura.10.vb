@@ -65,6 +65,7 @@ Partial Public Class zInsFattura
         ' The connection is closed before adding rows because inseriscirigaLenteDX opens it again
         ' when it finds it closed.
         If objConnection.State = ConnectionState.Open Then objConnection.Close()
+        Dim righe As Integer
 
         ' Each checked box adds one row, so invoice rows follow this order: frame, right lens,
         ' left lens, then the LACDX, LACSX and Liquido rows. Totals and decimals are recalculated
@@ -75,8 +76,10 @@ Partial Public Class zInsFattura
                 Button6.Enabled = True
             Else : Button6.Enabled = False
             End If
+            righe = DataGridView1.Rows.Count
             inseriscirigaMontatura()
-            aggiornatotali()
+            ' A line that could not be built adds no row, and so no totals.
+            If DataGridView1.Rows.Count > righe Then aggiornatotali()
             sistemadecimali()
             Button10.Visible = False
         End If
@@ -86,8 +89,9 @@ Partial Public Class zInsFattura
                 Button6.Enabled = True
             Else : Button6.Enabled = False
             End If
+            righe = DataGridView1.Rows.Count
             inseriscirigaLenteDX()
-            aggiornatotali()
+            If DataGridView1.Rows.Count > righe Then aggiornatotali()
             sistemadecimali()
             Button10.Visible = False
         End If
@@ -97,8 +101,9 @@ Partial Public Class zInsFattura
                 Button6.Enabled = True
             Else : Button6.Enabled = False
             End If
+            righe = DataGridView1.Rows.Count
             inseriscirigaLenteSX()
-            aggiornatotali()
+            If DataGridView1.Rows.Count > righe Then aggiornatotali()
             sistemadecimali()
             Button10.Visible = False
         End If
@@ -108,8 +113,9 @@ Partial Public Class zInsFattura
                 Button6.Enabled = True
             Else : Button6.Enabled = False
             End If
+            righe = DataGridView1.Rows.Count
             inseriscirigaLACDX()
-            aggiornatotali()
+            If DataGridView1.Rows.Count > righe Then aggiornatotali()
             sistemadecimali()
             Button10.Visible = False
         End If
@@ -119,8 +125,9 @@ Partial Public Class zInsFattura
                 Button6.Enabled = True
             Else : Button6.Enabled = False
             End If
+            righe = DataGridView1.Rows.Count
             inseriscirigaLACSX()
-            aggiornatotali()
+            If DataGridView1.Rows.Count > righe Then aggiornatotali()
             sistemadecimali()
             Button10.Visible = False
         End If
@@ -130,8 +137,9 @@ Partial Public Class zInsFattura
                 Button6.Enabled = True
             Else : Button6.Enabled = False
             End If
+            righe = DataGridView1.Rows.Count
             inseriscirigaLiquido()
-            aggiornatotali()
+            If DataGridView1.Rows.Count > righe Then aggiornatotali()
             sistemadecimali()
             Button10.Visible = False
         End If
@@ -144,6 +152,8 @@ Partial Public Class zInsFattura
 ' Normal completion also reaches this label; Err.Number is 0 then, so nothing is shown or logged.
 MyErrorHandler:
         If Err.Number <> 0 Then
+            If objReader IsNot Nothing AndAlso Not objReader.IsClosed Then objReader.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             ' Display generic message for error.
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             ' Log error to text file 
@@ -158,8 +168,6 @@ MyErrorHandler:
     ''' </summary>
     Private Sub inseriscirigaMontatura()
         On Error GoTo MyErrorHandler
-
-        DataGridView1.Rows.Add(1)
 
         Dim PrezzoFinale3 As Double
         PrezzoFinale3 = New Double
@@ -179,6 +187,7 @@ MyErrorHandler:
         ' Cell 9 keeps the same net price to 3 decimals, e.g. 81.9672 becomes 81.967, while cell 4
         ' gets 81.97.
         PrezzoFinaleIvato = Math.Round(PrezzoFinale3, 3, MidpointRounding.AwayFromZero)
+        DataGridView1.Rows.Add(1)
 
         Dim MontaturaFornitore As String
         MontaturaFornitore = ""
@@ -201,8 +210,7 @@ MyErrorHandler:
             MontaturaFornitore = MontaturaFornitore & " Colore " & zSchedaCliente.TextBox16.Text
         End If
 
-        ' Every cell write targets the last row, which is the one added at the start of this
-        ' method.
+        ' Every cell write targets the last row, which is the one added above.
         DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(0).Value = "n°"
         DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(1).Value = zSchedaCliente.TextBox77.Text
         DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(2).Value = ""
@@ -241,8 +249,6 @@ MyErrorHandler:
     ''' </summary>
     Private Sub inseriscirigaLenteDX()
         On Error GoTo MyErrorHandler
-
-        DataGridView1.Rows.Add(1)
 
         Dim PrezzoFinale3 As Double
         PrezzoFinale3 = New Double
@@ -345,6 +351,7 @@ MyErrorHandler:
         ' The connection is closed before the grid is filled, so later inserters can reopen it.
         If objConnection.State = ConnectionState.Open Then objConnection.Close()
 
+        DataGridView1.Rows.Add(1)
         DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(0).Value = "n°"
         DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(1).Value = zSchedaCliente.TextBox78.Text
         DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(2).Value = ""
