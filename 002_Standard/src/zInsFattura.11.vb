@@ -14,12 +14,11 @@ Partial Public Class zInsFattura
 
     On Error GoTo ErrorHandler
 
-    DataGridView1.Rows.Add(1)
     Dim sconto As Double
     Dim scontoR1 As Double
     ' Removes VAT from the gross price, so 100 at 22% gives 100 / 1.22 = 81.967. Int truncates a
-    ' fractional rate, so 22.5 counts as 22. Empty or non-numeric text raises an error after the
-    ' row at the top was already added, so that row stays in the grid with empty cells.
+    ' fractional rate, so 22.5 counts as 22. Empty or non-numeric text raises an error before the
+    ' row is added.
     sconto = zSchedaCliente.TextBox62.Text / (1 + (Int(zSchedaCliente.ComboBox9.Text) / 100))
     Math.Round(sconto, 2, MidpointRounding.AwayFromZero)
     ' Column 4 shows the 2-decimal price and column 9 keeps the 3-decimal one, so 81.967 becomes
@@ -87,8 +86,9 @@ Partial Public Class zInsFattura
     End If
 
 
-    ' Every write below targets Rows.Count - 1, which must be the row added at the start of the
-    ' method, so nothing may add or sort rows in between.
+    ' Every write below targets Rows.Count - 1, which must be the row added here, so nothing may
+    ' add or sort rows in between.
+    DataGridView1.Rows.Add(1)
     DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(0).Value = "n°"
     DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(1).Value = zSchedaCliente.TextBox80.Text
     DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(2).Value = ""
@@ -130,7 +130,6 @@ ErrorHandler:
 
     On Error GoTo ErrorHandler
 
-    DataGridView1.Rows.Add(1)
     Dim sconto As Double
     Dim scontoR1 As Double
 
@@ -138,6 +137,7 @@ ErrorHandler:
     Math.Round(sconto, 2, MidpointRounding.AwayFromZero)
     scontoR1 = Math.Round(sconto, 2, MidpointRounding.AwayFromZero)
     sconto = Math.Round(sconto, 3, MidpointRounding.AwayFromZero)
+    DataGridView1.Rows.Add(1)
     DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(0).Value = "n°"
     DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(1).Value = zSchedaCliente.TextBox81.Text
     DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(2).Value = ""
@@ -167,7 +167,6 @@ ErrorHandler:
 
     On Error GoTo ErrorHandler
 
-    DataGridView1.Rows.Add(1)
     Dim sconto As Double
     Dim scontoR1 As Double
 
@@ -175,6 +174,7 @@ ErrorHandler:
     Math.Round(sconto, 2, MidpointRounding.AwayFromZero)
     scontoR1 = Math.Round(sconto, 2, MidpointRounding.AwayFromZero)
     sconto = Math.Round(sconto, 3, MidpointRounding.AwayFromZero)
+    DataGridView1.Rows.Add(1)
     DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(0).Value = "n°"
     DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(1).Value = zSchedaCliente.TextBox82.Text
     DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(2).Value = ""
@@ -203,7 +203,6 @@ ErrorHandler:
 
     On Error GoTo ErrorHandler
 
-    DataGridView1.Rows.Add(1)
     Dim sconto As Double
     Dim scontoR1 As Double
 
@@ -214,6 +213,7 @@ ErrorHandler:
     Math.Round(sconto, 2, MidpointRounding.AwayFromZero)
     scontoR1 = Math.Round(sconto, 2, MidpointRounding.AwayFromZero)
     sconto = Math.Round(sconto, 3, MidpointRounding.AwayFromZero)
+    DataGridView1.Rows.Add(1)
     DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(0).Value = "n°"
     DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(1).Value = zSchedaCliente.TextBox83.Text
     DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(2).Value = ""
