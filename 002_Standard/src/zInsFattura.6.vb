@@ -150,6 +150,8 @@ Partial Public Class zInsFattura
 ' The normal path also reaches this label. Err.Number is then 0 and nothing is shown or logged.
 Err_Handler:
         If Err.Number <> 0 Then
+            ' Closing the connection also closes the reader left open by the failed read.
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.", MsgBoxStyle.OkOnly)
             ' The log line stores the date as day/month/year, with the hour and minute not
             ' zero-padded.
