@@ -373,16 +373,17 @@ Partial Public Class zInsFattura
         totaledifferenza = Me.DataGridView1.Rows.Item(Me.DataGridView1.CurrentRow.Index).Cells(5).Value - Me.DataGridView1.Rows.Item(Me.DataGridView1.CurrentRow.Index).Cells(7).Value
 
         'Imponibile Riga di GRID1
-        If Int(Me.TextBox14.Text) <> 0 Then
+        ' Any discount other than 0, including one below 1 such as 0,50, takes this branch.
+        If CDbl(Me.TextBox14.Text) <> 0 Then
             rof = Me.DataGridView1.Rows.Item(Me.DataGridView1.CurrentRow.Index).Cells(9).Value
             rife = Me.DataGridView1.Rows.Item(Me.DataGridView1.CurrentRow.Index).Cells(7).Value
             I = Me.DataGridView1.Rows.Item(Me.DataGridView1.CurrentRow.Index).Cells(1).Value
             IVARIGa = Me.DataGridView1.Rows.Item(Me.DataGridView1.CurrentRow.Index).Cells(6).Value
             ImponibileRiga = Math.Round((rof * (I)) - (rife), 2, MidpointRounding.AwayFromZero)
             IMPOSTARIGA = Math.Round((ImponibileRiga * IVARIGa) / 100, 2, MidpointRounding.AwayFromZero)
-            ' Price 100, quantity 2, discount 20 and VAT 22 give (100 + (100 - 10) * 0.22) * 2 -
-            ' 20 = 219.60.
-            TORNO = Math.Round(((rof + ((rof - (rife / I)) * IVARIGa / 100)) * I) - (rife), 2, MidpointRounding.AwayFromZero)
+            ' Price 100, quantity 2, discount 20 and VAT 22 give 200 + (200 - 20) * 0.22 - 20 =
+            ' 219.60.
+            TORNO = Math.Round(((rof * I) + ((rof * I) - rife) * IVARIGa / 100) - (rife), 2, MidpointRounding.AwayFromZero)
 
             Me.DataGridView1.Rows.Item(Me.DataGridView1.CurrentRow.Index).Cells(8).Value = TORNO
         Else
@@ -417,14 +418,18 @@ L0:
         cmd = New MySqlCommand("SELECT CONTENUTO FROM ARTIVA WHERE ARTIVA=@artiva", objConnection)
         ' The selected code is passed as a parameter rather than concatenated into the SQL text.
         cmd.Parameters.AddWithValue("@artiva", Me.ComboBox6.Text)
-        Reader = cmd.ExecuteReader
-        Reader.Read()
-        Me.TextBox13.Text = Reader.Item(0).ToString
-        Reader.Close()
-        If objConnection.State = ConnectionState.Open Then
-            objConnection.Close()
+        Try
+            Reader = cmd.ExecuteReader
+            Reader.Read()
+            Me.TextBox13.Text = Reader.Item(0).ToString
+            Reader.Close()
+        Finally
+            ' Closing the connection also closes the reader when no row matched.
+            If objConnection.State = ConnectionState.Open Then
+                objConnection.Close()
 
-        End If
+            End If
+        End Try
     End Sub
 
 End Class
