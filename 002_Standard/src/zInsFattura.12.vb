@@ -57,8 +57,9 @@ Partial Public Class zInsFattura
         Dim giorno, mese, anno As Integer
         Dim ris As Date
         ConnessioneExp = New MySqlConnection("Data Source=" & Principale.TextBoxDominioFatture.Text & ";Database=" & Principale.TextBoxDataBaseFatture.Text & ";User=" & Principale.TextBoxUserFatture.Text & ";Password=" & Principale.TextBoxPassFatture.Text & ";Connect Timeout=30;")
-        ' Any error from here on jumps to okexx. The statements are not in a transaction, so rows
-        ' inserted before the error stay stored.
+        ' Any error from here on jumps to okexx, where the open transaction is rolled back and the
+        ' connection is closed.
+        Dim Trans As MySqlTransaction = Nothing
         On Error GoTo okexx
         NumFatt = ""
         CKKodex = ""
@@ -103,7 +104,8 @@ Partial Public Class zInsFattura
             End If
         Next
         strdatimysq = "INSERT INTO Fatture (Numero,Giorno,Mese,Anno,Pagamento,ST,SIN,SIM,ARTIVA,Numerazione,Circuito,Operazione," & negoz & ",iva1,iva2,iva3,iva4) VALUES (" & mys2 & "," & giorno & "," & mese & "," & anno & ",@Pagamento,@ST,@SIN,@SIM,@ARTIVA,@Numerazione,@Circuito,'INS'" & valnegoz & ",@iva1,@iva2,@iva3,@iva4)"
-        cmdexp = New MySqlCommand(strdatimysq, ConnessioneExp)
+        Trans = ConnessioneExp.BeginTransaction()
+        cmdexp = New MySqlCommand(strdatimysq, ConnessioneExp, Trans)
         cmdexp.Parameters.AddWithValue("@Circuito", Principale.TextBoxCircuitoFatture.Text)
         cmdexp.Parameters.AddWithValue("@iva1", Principale.IVA1.Text)
         cmdexp.Parameters.AddWithValue("@iva2", Principale.IVA2.Text)
@@ -120,7 +122,7 @@ Partial Public Class zInsFattura
         ' The new row's ID is looked up by number, year, numbering and circuit, and mys2 then
         ' holds that ID rather than the invoice number. If no row matches, reading column 0 raises
         ' an error and control jumps to okexx.
-        cmdexpUp = New MySqlCommand("SELECT ID FROM Fatture WHERE Numero=" & mys2 & " AND Anno=" & anno & " AND Numerazione=@Numerazione AND Circuito=@Circuito", ConnessioneExp)
+        cmdexpUp = New MySqlCommand("SELECT ID FROM Fatture WHERE Numero=" & mys2 & " AND Anno=" & anno & " AND Numerazione=@Numerazione AND Circuito=@Circuito", ConnessioneExp, Trans)
         cmdexpUp.Parameters.AddWithValue("@Numerazione", Me.ComboBox7.Text)
         cmdexpUp.Parameters.AddWithValue("@Circuito", Principale.TextBoxCircuitoFatture.Text)
         datimysql = cmdexpUp.ExecuteReader()
@@ -142,7 +144,7 @@ Partial Public Class zInsFattura
             Cient_Part = "CN"
         End If
         strdatimysq = "INSERT INTO ClienteFattura (Fattura,RagSociale,Cognome,Nome,Via,N,CAP,Città,Piva,CF,Stato,Provincia,Intestazione,Circuito) VALUES (" & mys2 & ",@RagSociale,@Cognome,@Nome,@Via,@N,@CAP,@Citta,@Piva,@CF,@Stato,@Provincia,'" & Cient_Part & "',@Circuito)"
-        cmdexp = New MySqlCommand(strdatimysq, ConnessioneExp)
+        cmdexp = New MySqlCommand(strdatimysq, ConnessioneExp, Trans)
         cmdexp.Parameters.AddWithValue("@Circuito", Principale.TextBoxCircuitoFatture.Text)
         cmdexp.Parameters.AddWithValue("@RagSociale", Me.TextBox20.Text)
         cmdexp.Parameters.AddWithValue("@Cognome", Me.TextBox19.Text)
@@ -169,7 +171,7 @@ Partial Public Class zInsFattura
             PrezInk3 = DataGridView1.Rows(num).Cells(9).Value
             sconto = DataGridView1.Rows(num).Cells(6).Value / 100
             strdatimysq = "INSERT INTO ContenutoFattura (Fattura,Descrizione,Un,Quantità,PrezzoUni,AliquotaIVA,Sconto,CODICE,Circuito,Prez3) VALUES (" & mys2 & ",@Descrizione,@Un,@Quantita,@PrezzoUni,@AliquotaIVA,@Sconto,@Codice,@Circuito,@Prez3)"
-            cmdexpUp = New MySqlCommand(strdatimysq, ConnessioneExp)
+            cmdexpUp = New MySqlCommand(strdatimysq, ConnessioneExp, Trans)
             cmdexpUp.Parameters.AddWithValue("@Circuito", Principale.TextBoxCircuitoFatture.Text)
             cmdexpUp.Parameters.AddWithValue("@Descrizione", CKKodex)
             cmdexpUp.Parameters.AddWithValue("@Un", m1Arti)
@@ -190,7 +192,7 @@ Partial Public Class zInsFattura
         ' the line items use the ID read back above. The two match only if no other invoice for
         ' this circuit was inserted in between.
         strdatimysq = "SELECT max(ID) FROM Fatture WHERE Circuito=@Circuito"
-        cmdMax = New MySqlCommand(strdatimysq, ConnessioneExp)
+        cmdMax = New MySqlCommand(strdatimysq, ConnessioneExp, Trans)
         cmdMax.Parameters.AddWithValue("@Circuito", Principale.TextBoxCircuitoFatture.Text)
         datiMax = cmdMax.ExecuteReader()
         datiMax.Read()
@@ -199,7 +201,7 @@ Partial Public Class zInsFattura
         Dim Note1 As String
         Note1 = Me.TextBox23.Text()
         strdatimysq = "INSERT INTO Table01 (CampoA1,CampoA2,Circuito) VALUES ('" & MaxFattExp & "',@CampoA2,@Circuito)"
-        cmdexpUp = New MySqlCommand(strdatimysq, ConnessioneExp)
+        cmdexpUp = New MySqlCommand(strdatimysq, ConnessioneExp, Trans)
         cmdexpUp.Parameters.AddWithValue("@Circuito", Principale.TextBoxCircuitoFatture.Text)
         cmdexpUp.Parameters.AddWithValue("@CampoA2", Note1)
         da1expup = cmdexpUp.ExecuteScalar()
@@ -215,14 +217,14 @@ Partial Public Class zInsFattura
             TextBox13.Text = TextBox13.Text.Replace("’", "'")
             Arti11 = TextBox13.Text
             strdatimysq = "INSERT INTO Table03 (Codice,CampoA1,Note1,Circuito) VALUES ('" & MaxFattExp.ToString() & "',@CampoA1,@Note1,@Circuito)"
-            cmdexpUp = New MySqlCommand(strdatimysq, ConnessioneExp)
+            cmdexpUp = New MySqlCommand(strdatimysq, ConnessioneExp, Trans)
             cmdexpUp.Parameters.AddWithValue("@Circuito", Principale.TextBoxCircuitoFatture.Text)
             cmdexpUp.Parameters.AddWithValue("@CampoA1", MaxArti)
             cmdexpUp.Parameters.AddWithValue("@Note1", Arti11)
             da1expup = cmdexpUp.ExecuteScalar()
             Dim codArtiva As Object
             strdatimysq = "SELECT ID FROM Table03 WHERE Codice='" & MaxFattExp & "' AND Circuito=@Circuito"
-            cmdexpUp = New MySqlCommand(strdatimysq, ConnessioneExp)
+            cmdexpUp = New MySqlCommand(strdatimysq, ConnessioneExp, Trans)
             cmdexpUp.Parameters.AddWithValue("@Circuito", Principale.TextBoxCircuitoFatture.Text)
             datimysql = cmdexpUp.ExecuteReader()
             datimysql.Read()
@@ -231,11 +233,12 @@ Partial Public Class zInsFattura
             '----------------------------------------------
 
             strdatimysq = "UPDATE Fatture SET ARTIVA=@ARTIVA WHERE ID=" & MaxFattExp & " AND Circuito=@Circuito"
-            cmdexpUp = New MySqlCommand(strdatimysq, ConnessioneExp)
+            cmdexpUp = New MySqlCommand(strdatimysq, ConnessioneExp, Trans)
             cmdexpUp.Parameters.AddWithValue("@ARTIVA", codArtiva.ToString())
             cmdexpUp.Parameters.AddWithValue("@Circuito", Principale.TextBoxCircuitoFatture.Text)
             da1expup = cmdexpUp.ExecuteScalar()
         End If
+        Trans.Commit()
         If ConnessioneExp.State = ConnectionState.Open Then
             ConnessioneExp.Close()
         End If
@@ -250,6 +253,12 @@ okexx:
             ' The log line uses day/month/year and hour:minute without zero padding.
             IO.File.AppendAllText(nbfile, System.DateTime.Now.Day.ToString() & "/" & System.DateTime.Now.Month.ToString() & "/" & System.DateTime.Now.Year.ToString() & " Ora:" & System.DateTime.Now.Hour & ":" & System.DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString() & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
         Else
+        End If
+        On Error GoTo -1
+        On Error Resume Next
+        If ConnessioneExp.State = ConnectionState.Open Then
+            If Trans IsNot Nothing Then Trans.Rollback()
+            ConnessioneExp.Close()
         End If
     End Sub
     ''' <summary>
@@ -289,6 +298,8 @@ okexx:
             Dim nbfile As String
             nbfile = Application.StartupPath & "\Error.log"
             IO.File.AppendAllText(nbfile, System.DateTime.Now.Day.ToString() & "/" & System.DateTime.Now.Month.ToString() & "/" & System.DateTime.Now.Year.ToString() & " Ora:" & System.DateTime.Now.Hour & ":" & System.DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString() & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
+        Finally
+            ConnessioneExp.Close()
         End Try
     End Sub
 #Region "Split Payment"
@@ -343,15 +354,15 @@ okexx:
         For t = 0 To DataGridView1.RowCount - 1
             sommacampo = sommacampo + (DataGridView1(8, t).Value - DataGridView1(5, t).Value)
         Next
-        ' Exactly one comma means the text already has a decimal part. Otherwise ",00" is
-        ' appended.
-        If UBound(Split(sommacampo.ToString(), ",", -1, CompareMethod.Binary)) = 1 Then
+        ' Exactly one decimal separator means the text already has a decimal part. Otherwise the
+        ' separator and "00" are appended.
+        If UBound(Split(sommacampo.ToString(), System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator, -1, CompareMethod.Binary)) = 1 Then
             Dim misto As Object
             misto = ""
             Return Math.Round(sommacampo, 2, MidpointRounding.AwayFromZero).ToString() & misto
         Else
             Dim misto As Object
-            misto = ",00"
+            misto = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator & "00"
             Return Math.Round(sommacampo, 2, MidpointRounding.AwayFromZero).ToString() & misto
         End If
     End Function
