@@ -60,13 +60,15 @@ PrintDocument1.PrintPage
         ' Only the first row of DatiFatture is used. With no row, reading Item fails and the
         ' handler ends at L0.
         a.Read()
-        appoggio = a.Item(10)
+        appoggio = a.Item(10).ToString
 
         ' Column 10 holds the logo path. With a logo, the header is set in the 7-point bold font
         ' below the image from y 111; without one, it uses the 11-point bold font from y 20.
         If IO.File.Exists(appoggio) Then
 
-            e.Graphics.DrawImage(Image.FromFile(appoggio), 40, 10, 200, 100)
+            Dim logo As Image = Image.FromFile(appoggio)
+            e.Graphics.DrawImage(logo, 40, 10, 200, 100)
+            logo.Dispose()
 
 
             s3 = a.Item(1).ToString
@@ -756,6 +758,12 @@ PrintDocument1.PrintPage
             ' The next PrintPage call draws this page number and continues from ENDC.
             NumPagParziale = NumPagParziale + 1
         End If
+        F.Dispose()
+        F0.Dispose()
+        F1.Dispose()
+        F2.Dispose()
+        F3.Dispose()
+        F4.Dispose()
 
         If objConnection.State = ConnectionState.Open Then objConnection.Close()
 
@@ -764,6 +772,9 @@ L0:
         ' error, the message is shown and a line is appended to Error.log in the startup folder.
         ' The handler then exits with the rest of the page undrawn.
         If Err.Number Then
+            ' Closing the connection also closes the header reader if the error came before it was
+            ' closed.
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbNewLine & "Contattare il Fornitore del Software per segnalare l'errore.")
             File.AppendAllText(Application.StartupPath & "\Error.log", DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbNewLine)
             Exit Sub
