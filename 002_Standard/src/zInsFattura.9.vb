@@ -47,7 +47,9 @@ Partial Public Class zInsFattura
         ' Without one, it is drawn at 11 pt bold at the top of the page.
         If System.IO.File.Exists(NOMELOGO) Then
 
-            e.Graphics.DrawImage(Bitmap.FromFile(NOMELOGO), 40, 10, 200, 100)
+            Dim logo As Image = Bitmap.FromFile(NOMELOGO)
+            e.Graphics.DrawImage(logo, 40, 10, 200, 100)
+            logo.Dispose()
 
             Mystring = reader.Item(1).ToString
             e.Graphics.DrawString(Mystring, font7b, Brushes.Black, 40, 111)
@@ -613,6 +615,13 @@ Partial Public Class zInsFattura
         If objConnection.State = ConnectionState.Open Then objConnection.Close()
 L0:
         If Err.Number <> 0 Then
+            STARTC = 0
+            ENDC = 0
+            NumPagParziale = 1
+            NumeroRighe = DataGridView1.Rows.Count
+            NumPagine = Int(1 + (DataGridView1.Rows.Count / 20 - 0.01))
+            RIGHEfatte = 0
+            RigaI = 0
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbNewLine & _
                    "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim LogFile As String = Application.StartupPath & "\Error.log"
