@@ -219,11 +219,11 @@ Partial Public Class zInsFattura
 
         'AGGIORNATOTALI
         '  datagridview2------imponibile
-        DataGridView2.Rows(Riga).Cells(0).Value = (DataGridView2.Rows(Riga).Cells(0).Value + DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(5).Value) * 1
+        DataGridView2.Rows(Riga).Cells(0).Value = DataGridView2.Rows(Riga).Cells(0).Value + (DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(5).Value * 1)
         '  datagridview2------imposta
         DataGridView2.Rows(Riga).Cells(2).Value = DataGridView2.Rows(Riga).Cells(2).Value + (DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value * 1)
         '  datagridview2------totale
-        DataGridView2.Rows(Riga).Cells(3).Value = (DataGridView2.Rows(Riga).Cells(3).Value + DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(8).Value) * 1
+        DataGridView2.Rows(Riga).Cells(3).Value = DataGridView2.Rows(Riga).Cells(3).Value + (DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(8).Value * 1)
 
         '  datagridview3------imponibile
         DataGridView3.Rows(0).Cells(0).Value = DataGridView3.Rows(0).Cells(0).Value + (DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value * 1)
@@ -282,11 +282,11 @@ errore:
 
         'AGGIORNATOTALI
         '  datagridview2------imponibile
-        DataGridView2.Rows(Riga).Cells(0).Value = (DataGridView2.Rows(Riga).Cells(0).Value + DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value) * 1
+        DataGridView2.Rows(Riga).Cells(0).Value = DataGridView2.Rows(Riga).Cells(0).Value + (DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value * 1)
         '  datagridview2------imposta
         DataGridView2.Rows(Riga).Cells(2).Value = DataGridView2.Rows(Riga).Cells(2).Value + (DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value * 1)
         '  datagridview2------totale
-        DataGridView2.Rows(Riga).Cells(3).Value = (DataGridView2.Rows(Riga).Cells(3).Value + DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(8).Value) * 1
+        DataGridView2.Rows(Riga).Cells(3).Value = DataGridView2.Rows(Riga).Cells(3).Value + (DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(8).Value * 1)
 
         '  datagridview3------imponibile
         DataGridView3.Rows(0).Cells(0).Value = DataGridView3.Rows(0).Cells(0).Value + (DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value * 1)
