@@ -119,6 +119,9 @@ errore:
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             'SALVA NEL FILE ERRORI
             File.AppendAllText(Application.StartupPath & "\Error.log", DateTime.Now.Day.ToString + "/" + DateTime.Now.Month.ToString + "/" + DateTime.Now.Year.ToString + " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString() & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
+            If objConnection.State <> ConnectionState.Closed Then
+                objConnection.Close()
+            End If
         Else
             'ALTRI CONTROLLI NEL CASO DI SUCCESSO
         End If
@@ -173,6 +176,9 @@ errore:
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             'SALVA NEL FILE ERRORI
             File.AppendAllText(Application.StartupPath & "\Error.log", DateTime.Now.Day.ToString + "/" + DateTime.Now.Month.ToString + "/" + DateTime.Now.Year.ToString + " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString() & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
+            If objConnection.State <> ConnectionState.Closed Then
+                objConnection.Close()
+            End If
         Else
             'ALTRI CONTROLLI NEL CASO DI SUCCESSO
         End If
@@ -357,7 +363,7 @@ errore:
         End If
 
         ' Discount 100,00 enables Button9. 100,01 does not, because the upper bound is strict.
-        If CDbl(TextBox14.Text) > 0 And CDbl(TextBox14.Text) < 100.01 Then Button9.Enabled = True Else Button9.Enabled = False
+        If dSconto > 0 And dSconto < 100.01 Then Button9.Enabled = True Else Button9.Enabled = False
 
     End Sub
 
@@ -366,9 +372,8 @@ errore:
         Dim dSconto As Double
         Dim dTotale As Double
         dSconto = CDbl(TextBox14.Text)
-        dTotale = CDbl(TextBox12.Text)
+        dTotale = CDbl(TextBox12.Text) * 1 * CDbl(TextBox10.Text)
 
-        ' Here the total is the price alone, without the quantity factor.
         If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And dSconto <= dTotale Then
             Button5.Enabled = True
         Else
