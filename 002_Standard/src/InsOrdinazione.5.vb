@@ -162,7 +162,7 @@ errorHandler:
             DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(8).Value = m
         Else
             Double.TryParse(TextBox12.Text, x)
-            x = (Math.Round(x, 3, MidpointRounding.AwayFromZero)).ToString() + vv
+            x = Math.Round(x, 3, MidpointRounding.AwayFromZero)
             ' With no discount this is (price + price × rate/100 − discount) × quantity. Price 10,
             ' rate 20, quantity 3 gives 36,00.
             DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(8).Value = Math.Round(((x + ((DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(9).Value * (DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(6).Value / 100))) - DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value)) * DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(1).Value, 2, MidpointRounding.AwayFromZero)
@@ -216,16 +216,16 @@ errorHandler:
                 ' This mapping must keep the same row order as aggiornatotali. A rate text not
                 ' listed leaves iva at 0, so the line is taken off the first row.
                 Select Case DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(6).Value.ToString
-                    Case "Esente"
+                    Case Principale.IVA1.Text
                         iva = 0
                         i = 0
-                    Case "4"
+                    Case Principale.IVA2.Text
                         iva = 1
                         i = 4
-                    Case "10"
+                    Case Principale.IVA3.Text
                         iva = 2
                         i = 10
-                    Case "20"
+                    Case Principale.IVA4.Text
                         iva = 3
                         i = 20
                 End Select
