@@ -159,7 +159,7 @@ Partial Public Class InsOrdinazione
             command72 = New OleDbCommand(query, objConnection)
             adapter72 = command72.ExecuteScalar
         Else
-            If cercatipocliente = 0 Then MsgBox("I Dati del Fornitore sono stati rimossi dal DataBase!" & Chr(13) & "L'Ordinazione sarà emessa con i dati visualizzati.", MsgBoxStyle.Exclamation)
+            MsgBox("I Dati del Fornitore sono stati rimossi dal DataBase!" & Chr(13) & "L'Ordinazione sarà emessa con i dati visualizzati.", MsgBoxStyle.Exclamation)
             TextBox8.Text = TextBox8.Text.Replace("'", "''")
             TextBox3.Text = TextBox3.Text.Replace("'", "''")
             TextBox4.Text = TextBox4.Text.Replace("'", "''")
@@ -257,6 +257,8 @@ Partial Public Class InsOrdinazione
         Immediata = 0
 errorHandler:
         If Err.Number <> 0 Then
+            If reader10 IsNot Nothing AndAlso Not reader10.IsClosed Then reader10.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & Chr(13) & Chr(10) & "Contattare il Fornitore del Software per segnalare l'errore.")
             File.AppendAllText(Application.StartupPath & "\Error.log", DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & Chr(13) + Chr(10))
         End If
