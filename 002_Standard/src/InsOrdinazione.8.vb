@@ -403,6 +403,7 @@ Partial Public Class InsOrdinazione
 
         End If
 
+        Dim scontoInserito As Double = CDbl(TextBox14.Text)
         ' Subtracts the old line amounts (columns 5, 7 and 8) from the per-rate and grand totals.
         ' This must run before the cells are rewritten below.
         DataGridView2.Rows(tipoiva).Cells(0).Value = Math.Round((DataGridView2.Rows(tipoiva).Cells(0).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value), 2, MidpointRounding.AwayFromZero)
@@ -512,14 +513,17 @@ deshestr:
         Dim strselect As New OleDb.OleDbCommand(strsql, objConnection)
         ' OleDb binds "?" parameters by position, not by name.
         strselect.Parameters.AddWithValue("?", QUALEAR)
-        Dim strrsr As OleDb.OleDbDataReader
-        strrsr = strselect.ExecuteReader()
-        ' Only the first matching row is read.
-        strrsr.Read()
-        TextBox13.Text = strrsr.Item(0).ToString
+        Dim strrsr As OleDb.OleDbDataReader = Nothing
+        Try
+            strrsr = strselect.ExecuteReader()
+            ' Only the first matching row is read.
+            strrsr.Read()
+            TextBox13.Text = strrsr.Item(0).ToString
 
-        strrsr.Close()
-        If objConnection.State = ConnectionState.Open Then objConnection.Close()
+        Finally
+            If strrsr IsNot Nothing Then strrsr.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
+        End Try
 
     End Sub
 
