@@ -56,7 +56,9 @@ Partial Public Class zInsOrdinazione
         ' When the path points at an existing file, that image is drawn with the lines below it in
         ' small type. Otherwise the same lines are printed larger, in the title font.
         If System.IO.File.Exists(LOGO0) = True Then
-            e.Graphics.DrawImage(System.Drawing.Image.FromFile(LOGO0), 40, 10, 200, 100)
+            Dim ImmagineLogo As Image = System.Drawing.Image.FromFile(LOGO0)
+            e.Graphics.DrawImage(ImmagineLogo, 40, 10, 200, 100)
+            ImmagineLogo.Dispose()
             Stringa = Rs(1).ToString
             e.Graphics.DrawString(Stringa, FontIntestazioneSmall, Brushes.Black, 40, 111)
 
@@ -500,8 +502,8 @@ Partial Public Class zInsOrdinazione
             NumPagParziale = NumPagParziale + 1
         End If
 
-        ' This line is reached only without an error. A jump to the handler leaves the connection
-        ' as it was.
+        ' This line is reached only without an error. After an error the handler closes the
+        ' reader and the connection.
         If objConnection.State = ConnectionState.Open Then
             objConnection.Close()
         End If
@@ -514,8 +516,16 @@ ErrorHandler:
             Dim NomeFile As String
             NomeFile = Application.StartupPath & "\Error.log"
             System.IO.File.AppendAllText(NomeFile, DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " " & "Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - " & "Error Number: " & Err.Number & " " & "Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
+            If Rs IsNot Nothing AndAlso Not Rs.IsClosed Then Rs.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
         Else
         End If
+        Font.Dispose()
+        Font1.Dispose()
+        FontTitolo.Dispose()
+        FontOggetto.Dispose()
+        FontIntestazione.Dispose()
+        FontIntestazioneSmall.Dispose()
     End Sub
 
 #End Region
