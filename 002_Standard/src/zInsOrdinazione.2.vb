@@ -84,6 +84,9 @@ Partial Public Class zInsOrdinazione
 
         Exit Sub
 Err_Handler:
+        If objConnection.State = ConnectionState.Open Then
+            objConnection.Close()
+        End If
         MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
 
         Dim lsPath As String
@@ -164,6 +167,9 @@ Err_Handler:
 
         Exit Sub
 Err_Handler:
+        If objConnection.State = ConnectionState.Open Then
+            objConnection.Close()
+        End If
         MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
 
         Dim lsPath As String
