@@ -30,13 +30,13 @@ Partial Public Class zInsPreventivo
 
     Private Sub riempidaticlienti()
         On Error GoTo Err_Routine
+        If ComboBox1.SelectedIndex < 0 Then Exit Sub
         If objConnection.State = ConnectionState.Closed Then
             objConnection.Open()
         End If
         Dim Query = "SELECT * FROM Anagrafica WHERE ID=@ID"
         Dim Comando As New MySqlCommand(Query, objConnection)
-        ' CLIENTE must stay parallel to the ComboBox1 items. With no selection (index -1), the
-        ' lookup raises and control jumps to Err_Routine.
+        ' CLIENTE must stay parallel to the ComboBox1 items.
         Comando.Parameters.AddWithValue("@ID", CLIENTE(ComboBox1.SelectedIndex))
         Dim Dati As MySqlDataReader
         Dati = Comando.ExecuteReader()
@@ -81,6 +81,7 @@ Partial Public Class zInsPreventivo
 ' Normal completion also falls through here, with Err.Number 0.
 Err_Routine:
         If Err.Number <> 0 Then
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf &
                        "Contattare il Fornitore del Software per segnalare l'errore.")
             System.IO.File.AppendAllText(Application.StartupPath & "\Error.log", Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" &
