@@ -102,6 +102,7 @@ Partial Public Class zInsOrdinazione
         If objConnection.State = ConnectionState.Open Then objConnection.Close()
         GoTo EndSub
 Err_Handler:
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
         MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
         ' The date is written as day/month/year, and hour and minute are not zero-padded.
         File.AppendAllText(Application.StartupPath & "\Error.log", DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & Environment.NewLine)
@@ -143,6 +144,7 @@ EndSub:
         If objConnection.State = ConnectionState.Open Then objConnection.Close()
         GoTo EndSub
 Err_Handler:
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
         MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
         File.AppendAllText(Application.StartupPath & "\Error.log", DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & Environment.NewLine)
 EndSub:
@@ -292,7 +294,7 @@ Err_Handler:
         End If
         ' Enables Button9 for values above 0 and below 100.01, so "100,00" is accepted and "0"
         ' is not.
-        If TextBox14.Text > 0 And TextBox14.Text < 100.01 Then
+        If Marg > 0 And Marg < 100.01 Then
             Button9.Enabled = True
         Else
             Button9.Enabled = False
@@ -305,9 +307,8 @@ Err_Handler:
         On Error Resume Next
         Dim Marg As Double
         Dim Total_fin As Double
-        ' Here the bound is TextBox12 alone, not TextBox12 multiplied by TextBox10.
         Marg = TextBox14.Text
-        Total_fin = TextBox12.Text
+        Total_fin = TextBox12.Text * 1 * TextBox10.Text
         If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And Marg <= Total_fin Then
             Button5.Enabled = True
         Else
