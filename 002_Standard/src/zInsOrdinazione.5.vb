@@ -206,7 +206,7 @@ ERRORE:
         Else
             'calcoli norm
             Double.TryParse(TextBox12.Text, val)
-            val = Round(val, 3, MidpointRounding.AwayFromZero) & decimale
+            val = Round(val, 3, MidpointRounding.AwayFromZero)
             ' The per-unit gross is rounded to 2 decimals before it is multiplied by the quantity.
             ' Example: price 10, VAT 20, no discount, qty 3 gives 12 * 3 = 36.
             DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(8).Value = Math.Round(Math.Round(val +
@@ -268,16 +268,16 @@ ERRORE:
 
                 'dg4
                 Select Case DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(6).Value.ToString
-                    Case "Esente"
+                    Case Principale.IVA1.Text
                         indice = 0
                         IVAVALORE = 0
-                    Case "4"
+                    Case Principale.IVA2.Text
                         indice = 1
                         IVAVALORE = 4
-                    Case "10"
+                    Case Principale.IVA3.Text
                         indice = 2
                         IVAVALORE = 10
-                    Case "20"
+                    Case Principale.IVA4.Text
                         indice = 3
                         IVAVALORE = 20
                 End Select
