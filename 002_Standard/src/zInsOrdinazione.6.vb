@@ -99,9 +99,10 @@ Partial Public Class zInsOrdinazione
       objConnection.Close()
     End If
     Exit Sub
-' An error on any line above skips the closing steps, so the connection can stay open.
+' An error on any line above skips the closing steps, so the connection is closed here.
 Err_:
     If Err.Number <> 0 Then
+      If objConnection.State = ConnectionState.Open Then objConnection.Close()
       MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
       Dim logPath As String = System.Windows.Forms.Application.StartupPath + "\Error.log"
       ' Date parts are not zero-padded; 9:05 on 3 July is logged as "3/7/... Ora:9:5".
