@@ -231,11 +231,9 @@ Partial Public Class zInsOrdinazione
             querySCA3.Parameters.AddWithValue("@Intestazione", tipoCliente)
             ReaderAV = querySCA3.ExecuteScalar()
         Else
-            ' The message appears only for ID 0. A nonzero ID that is no longer in Fornitori falls
-            ' back to the typed fields without a warning.
-            If ClienteDaUtilizzare = 0 Then
-                MsgBox("I Dati del Fornitore sono stati rimossi dal DataBase!" & Chr(13) & "L'Ordinazione sarà emessa con i dati visualizzati.", MsgBoxStyle.Exclamation)
-            End If
+            ' The message appears whenever the supplier's row is missing: for ID 0 (no supplier
+            ' picked) as for a picked supplier no longer in Fornitori.
+            MsgBox("I Dati del Fornitore sono stati rimossi dal DataBase!" & Chr(13) & "L'Ordinazione sarà emessa con i dati visualizzati.", MsgBoxStyle.Exclamation)
 
             Dim det As Object
 
@@ -349,6 +347,7 @@ Partial Public Class zInsOrdinazione
 
 errHandler:
         If Err.Number <> 0 Then
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbNewLine & "Contattare il Fornitore del Software per segnalare l'errore.")
             ' Err.Erl is 0 unless the failing statement carries a line label.
             System.IO.File.AppendAllText(System.Windows.Forms.Application.StartupPath & "\Error.log", System.DateTime.Now.Day.ToString & "/" & System.DateTime.Now.Month.ToString & "/" & System.DateTime.Now.Year.ToString & " Ora:" & Now.Hour & ":" & Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbNewLine)
