@@ -10,18 +10,21 @@ Partial Public Class zInsOrdinazione
         ' leaves it closed.
         If Me.objConnection.State = ConnectionState.Closed Then Me.objConnection.Open()
         Dim cmd As MySqlCommand
-        Dim dr As MySqlDataReader
+        Dim dr As MySqlDataReader = Nothing
         Dim t11 As String
         t11 = ComboBox6.Text
         cmd = New MySqlCommand("SELECT CONTENUTO FROM ARTIVA WHERE ARTIVA=@artiva", objConnection)
         ' The combo text is passed as a parameter rather than joined into the SQL text.
         cmd.Parameters.AddWithValue("@artiva", t11)
-        dr = cmd.ExecuteReader
-        dr.Read()
-        ' Only the first matching row's CONTENUTO is shown.
-        TextBox13.Text = dr(0).ToString
-        dr.Close()
-        If Me.objConnection.State = ConnectionState.Open Then Me.objConnection.Close()
+        Try
+            dr = cmd.ExecuteReader
+            dr.Read()
+            ' Only the first matching row's CONTENUTO is shown.
+            TextBox13.Text = dr(0).ToString
+        Finally
+            If dr IsNot Nothing Then dr.Close()
+            If Me.objConnection.State = ConnectionState.Open Then Me.objConnection.Close()
+        End Try
     End Sub
 
     Private Sub DataGridView1_Click(ByVal sender As Object, ByVal e As EventArgs) Handles DataGridView1.Click
