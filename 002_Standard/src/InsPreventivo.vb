@@ -285,10 +285,10 @@ Err_foForm:
             With Me
                 com = New System.Data.OleDb.OleDbCommand(sqlStringNumeroCodici, objConnection)
                 Dim dbread As OleDb.OleDbDataReader = com.ExecuteReader
-                ' The row count from the first query sets how many rows are read here, so
-                ' Materiale must not change between the two queries.
+                ' The row count from the first query caps how many rows are read here; rows
+                ' deleted between the two queries end the loop early.
                 For i = 0 To rsNumeroCodici - 1
-                    dbread.Read()
+                    If Not dbread.Read() Then Exit For
                     ComboBox5.Items.Add(dbread(0))
                 Next
                 dbread.Close()
@@ -302,6 +302,7 @@ Err_foForm:
 Err_foForm:
         If Err.Number <> 0 Then
 
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.", MsgBoxStyle.OkOnly)
             Dim ErrFile As String = Application.StartupPath & "\Error.log"
 
@@ -383,6 +384,7 @@ Err_foForm:
 Err_foForm:
         If Err.Number <> 0 Then
 
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.", MsgBoxStyle.OkOnly)
             Dim ErrFile As String = Application.StartupPath & "\Error.log"
 
