@@ -265,7 +265,7 @@ eseguiultimasoris:
             Dim myReader As MySqlDataReader
             myReader = mycommand.ExecuteReader()
             For i = 0 To array - 1
-                myReader.Read()
+                If Not myReader.Read() Then Exit For
                 ComboBox5.Items.Add(myReader(0))
             Next
             myReader.Close()
@@ -276,6 +276,7 @@ eseguiultimasoris:
         GoTo eseguiultimasoris
 
 ErrorHandler:
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
         MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
 
         Dim filepath As String = Application.StartupPath & "\Error.log"
@@ -348,6 +349,7 @@ eseguiultimasoris:
 
 
 ErrorHandler:
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
         MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
 
         Dim filepath As String = Application.StartupPath & "\Error.log"
