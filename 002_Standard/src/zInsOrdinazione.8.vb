@@ -476,6 +476,7 @@ Partial Public Class zInsOrdinazione
                 posizione = 3
         End Select
 
+        Dim scontoInserito As Double = CDbl(TextBox14.Text)
         ' The line's old amounts are subtracted from its rate row before the line is overwritten.
         ' If the rate cell matches none of the four rates, posizione stays 0 and row 0 is
         ' adjusted.
