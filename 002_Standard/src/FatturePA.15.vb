@@ -312,7 +312,7 @@ Partial Public Class FatturePA
             Dim lettore As OleDbDataReader
             Dim RecordCount As Integer
 
-            SQL = "SELECT Count(*) FROM iPdA WHERE IDPdA=?"
+            SQL = "SELECT Count(*) FROM iPdA WHERE PdaID=?"
             comando = New OleDbCommand(SQL, objConnection)
             comando.Parameters.AddWithValue("?", DataGridView24.Item(1, DataGridView24.CurrentRow.Index).Value.ToString)
             lettore = comando.ExecuteReader()
@@ -375,7 +375,7 @@ Partial Public Class FatturePA
             Dim lettore As OleDbDataReader
             Dim RecordCount As Integer
 
-            SQL = "SELECT Count(*) FROM iPdA WHERE IDPdA=?"
+            SQL = "SELECT Count(*) FROM iPdA WHERE PdaID=?"
             comando = New OleDbCommand(SQL, objConnection)
             comando.Parameters.AddWithValue("?", DataGridView24.Item(1, DataGridView24.CurrentRow.Index).Value.ToString)
             lettore = comando.ExecuteReader()
