@@ -58,7 +58,7 @@ Partial Public Class zFatturePA
             sSQL = "SELECT * FROM FattureElettroniche WHERE DOC=" & NumeroDoc & ""
             objCmd = New MySqlCommand(sSQL, objConnection)
             MyDataSet = objCmd.ExecuteReader
-
+            Try
 
             ' This loop runs exactly Conteggio times and never checks what Read returns. The count
             ' query and this select must keep the same WHERE clause. If they disagree, Item is
@@ -97,17 +97,15 @@ Partial Public Class zFatturePA
                     ' throws. Only the first matching row is used; any further rows are ignored.
                     MyDataSetDT.Read()
 
-                    ' CType to String throws InvalidCastException on a NULL column. The ToString
-                    ' calls in the other sections turn NULL into an empty string instead. Columns
-                    ' 2 to 8 of this table must therefore be non-NULL. The table is read with
-                    ' SELECT *, so these indexes follow its column order.
-                    ComboBox1.Text = CType(MyDataSetDT.Item(2), String)
-                    TextBox3.Text = CType(MyDataSetDT.Item(3), String)
-                    TextBox4.Text = CType(MyDataSetDT.Item(4), String)
-                    TextBox5.Text = CType(MyDataSetDT.Item(5), String)
-                    TextBox6.Text = CType(MyDataSetDT.Item(6), String)
-                    TextBox7.Text = CType(MyDataSetDT.Item(7), String)
-                    TextBox8.Text = CType(MyDataSetDT.Item(8), String)
+                    ' ToString turns a NULL column into an empty box, as in the other sections. The
+                    ' table is read with SELECT *, so these indexes follow its column order.
+                    ComboBox1.Text = MyDataSetDT.Item(2).ToString
+                    TextBox3.Text = MyDataSetDT.Item(3).ToString
+                    TextBox4.Text = MyDataSetDT.Item(4).ToString
+                    TextBox5.Text = MyDataSetDT.Item(5).ToString
+                    TextBox6.Text = MyDataSetDT.Item(6).ToString
+                    TextBox7.Text = MyDataSetDT.Item(7).ToString
+                    TextBox8.Text = MyDataSetDT.Item(8).ToString
 
                     MyDataSetDT.Close()
                     '************************************************************
@@ -1221,8 +1219,10 @@ Partial Public Class zFatturePA
             Next ContFatt
 
             ' The invoice reader supplies the next row on every pass, so it can be closed only
-            ' after the last invoice row has been processed.
+            ' after the last invoice row has been processed, or when the load fails.
+            Finally
             MyDataSet.Close()
+            End Try
 
         End If
 
