@@ -87,16 +87,14 @@ Partial Public Class zFatturePA
                     ' header rows.
                     dtrDocumento.Read()
 
-                    ' These columns are assigned without ToString, unlike every other section. A
-                    ' NULL in columns 2 to 8 fails the conversion to String instead of leaving the
-                    ' box empty.
-                    ComboBox1.Text = dtrDocumento(2)
-                    TextBox3.Text = dtrDocumento(3)
-                    TextBox4.Text = dtrDocumento(4)
-                    TextBox5.Text = dtrDocumento(5)
-                    TextBox6.Text = dtrDocumento(6)
-                    TextBox7.Text = dtrDocumento(7)
-                    TextBox8.Text = dtrDocumento(8)
+                    ' ToString leaves the box empty for a NULL column, as in every other section.
+                    ComboBox1.Text = dtrDocumento(2).ToString
+                    TextBox3.Text = dtrDocumento(3).ToString
+                    TextBox4.Text = dtrDocumento(4).ToString
+                    TextBox5.Text = dtrDocumento(5).ToString
+                    TextBox6.Text = dtrDocumento(6).ToString
+                    TextBox7.Text = dtrDocumento(7).ToString
+                    TextBox8.Text = dtrDocumento(8).ToString
                     dtrDocumento.Close()
 
                     'Cedente Prestatore originale
