@@ -539,19 +539,6 @@ Public Class FatturePA
         End Using
     End Function
 
-    ' The button of the form pressed as its user presses it: the tab pages that hold it brought to
-    ' the front first.
-    Private Sub Clicca(ByVal form As Form, ByVal nome As String)
-        Dim pulsante As Button = Casella(form, nome)
-        Dim c As Control = pulsante
-        Do While c.Parent IsNot Nothing
-            If TypeOf c Is TabPage Then CType(c.Parent, TabControl).SelectedTab = c
-            c = c.Parent
-        Loop
-        Assert.IsTrue(pulsante.Visible AndAlso pulsante.Enabled, nome & " visible")
-        pulsante.PerformClick()
-    End Sub
-
     ' The box filled and left for the next one, as its user leaves it.
     Private Sub Lascia(ByVal form As Form, ByVal nome As String, ByVal testo As String)
         Dim box As Control = Casella(form, nome)

@@ -37,10 +37,10 @@ Public Class FatturePA48
             Casella(fpa, "TextBox83").Text = "16.00"
             Casella(fpa, "TextBox81").Text = "400.00"
             Casella(fpa, "TextBox84").Text = "22.00"
-            Premi2(fpa, "Button14")
+            Clicca(fpa, "Button14")
             Linea(fpa, "Montatura Aurora", "400", "22.00")
             Linea(fpa, "Custodia", "100", "10.00")
-            Premi2(fpa, "Button13")
+            Clicca(fpa, "Button13")
             xml = Casella(fpa, "TextBox172").Text
             chiaro = Casella(fpa, "TextBox2").Text
         Finally
@@ -78,7 +78,7 @@ Public Class FatturePA48
                 Casella(fpa, "TextBox190").Text = "122.00"
                 Casella(fpa, "TextBox197").Text = abi
                 Casella(fpa, "TextBox198").Text = "01600"
-                Premi2(fpa, "Button21")
+                Clicca(fpa, "Button21")
             Next
             righe = CType(Casella(fpa, "DataGridView21"), DataGridView).RowCount
             visti = messaggi.ToArray()
@@ -111,7 +111,7 @@ Public Class FatturePA48
         CType(Casella(fpa, "CheckBox9"), CheckBox).Checked = True
         Casella(fpa, "TextBox79").Text = "2.00"
         CType(Casella(fpa, "CheckBox12"), CheckBox).Checked = True
-        Premi2(fpa, "Button15")
+        Clicca(fpa, "Button15")
     End Sub
 
     ' A line of one piece at the price and rate given, with its VAT summary.
@@ -125,17 +125,7 @@ Public Class FatturePA48
         Casella(fpa, "TextBox166").Text = iva
         Casella(fpa, "TextBox179").Text = iva
         Casella(fpa, "ComboBox29").Text = "I"
-        Premi2(fpa, "Button12")
-    End Sub
-
-    ' A button of the composer pressed, the tab pages that hold it brought to the front first.
-    Private Sub Premi2(ByVal fpa As Form, ByVal nome As String)
-        Dim c As Control = Casella(fpa, nome)
-        Do While c.Parent IsNot Nothing
-            If TypeOf c Is TabPage Then CType(c.Parent, TabControl).SelectedTab = c
-            c = c.Parent
-        Loop
-        Clic(fpa, nome)
+        Clicca(fpa, "Button12")
     End Sub
 
 End Class

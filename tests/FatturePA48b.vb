@@ -16,8 +16,8 @@ Public Class FatturePA48b
             Dim fpa As Form = Pacchetti(principale)
             Seleziona(fpa, "DataGridView24")
             messaggi.Clear()
-            Pigia(fpa, "Button84") ' remove the file from the PdA
-            Pigia(fpa, "Button85") ' edit the PdA
+            Clicca(fpa, "Button84") ' remove the file from the PdA
+            Clicca(fpa, "Button85") ' edit the PdA
             Assert.AreEqual({"Rimuovere il file IT01234567890_00001.xml.p7m dal PdA ID:PdA2026?", "PdA già chiuso. Impossibile Rimuovere il file.",
                              "Modificare i dati del PdA ID:PdA2026?", "PdA già chiuso. Impossibile modificare."}, messaggi.ToArray())
         Finally
@@ -41,7 +41,7 @@ Public Class FatturePA48b
             Sqlite("Database.mdb", "UPDATE iPdA SET Firmato='SI',FileFirmato='" & firmato & "',NomeFileFirmato='iPdA_7.xml.p7m';")
             Seleziona(fpa, "DataGridView26")
             Assert.IsTrue(CType(Casella(fpa, "CheckBox70"), CheckBox).Checked, "Firmato")
-            Pigia(fpa, "Button104")
+            Clicca(fpa, "Button104")
             Assert.IsFalse(CType(Casella(fpa, "CheckBox70"), CheckBox).Checked, "Firmato")
         Finally
             Esci(principale)
@@ -63,12 +63,12 @@ Public Class FatturePA48b
         Attendi(Function() fpa.Visible)
         Casella(fpa, "TextBox364").Text = "PdA2026"
         Casella(fpa, "TextBox361").Text = "Fatture PA"
-        Pigia(fpa, "Button92")
+        Clicca(fpa, "Button92")
         Sqlite("Database.mdb", "INSERT INTO FileGruppo (IDPdA,FileNome) VALUES ('PdA2026','IT01234567890_00001.xml.p7m');" &
                "UPDATE PdA SET Zippato='PdA2026.zip',Firmato='SI',Marcato='SI',Archiviato='SI',NomeArchivio='Disco 1';")
         Seleziona(fpa, "DataGridView24")
         Casella(fpa, "TextBox368").Text = "7"
-        Pigia(fpa, "Button87")
+        Clicca(fpa, "Button87")
         Return fpa
     End Function
 
@@ -78,19 +78,6 @@ Public Class FatturePA48b
         Davanti(griglia)
         griglia.CurrentCell = griglia.Item(1, 0)
         Solleva(griglia, "OnCellClick", New DataGridViewCellEventArgs(1, 0))
-    End Sub
-
-    ' A button of the packages' tabs pressed, its tab brought to the front.
-    Private Sub Pigia(ByVal fpa As Form, ByVal nome As String)
-        Davanti(Casella(fpa, nome))
-        Clic(fpa, nome)
-    End Sub
-
-    Private Sub Davanti(ByVal c As Control)
-        Do While c.Parent IsNot Nothing
-            If TypeOf c Is TabPage Then CType(c.Parent, TabControl).SelectedTab = c
-            c = c.Parent
-        Loop
     End Sub
 
 End Class

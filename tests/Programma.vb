@@ -373,6 +373,23 @@ Friend Module Programma
         End If
     End Sub
 
+    ' The tab pages that hold the control brought to the front, as its user brings them to reach it.
+    Sub Davanti(ByVal c As Control)
+        Do While c.Parent IsNot Nothing
+            If TypeOf c Is TabPage Then CType(c.Parent, TabControl).SelectedTab = c
+            c = c.Parent
+        Loop
+    End Sub
+
+    ' The button of the form pressed as its user presses it: the tab pages that hold it brought to
+    ' the front first.
+    Sub Clicca(ByVal form As Form, ByVal nome As String)
+        Dim pulsante As Button = Casella(form, nome)
+        Davanti(pulsante)
+        Assert.IsTrue(pulsante.Visible AndAlso pulsante.Enabled, nome & " visible")
+        pulsante.PerformClick()
+    End Sub
+
     ' A button of the form pressed.
     Sub Clic(ByVal form As Form, ByVal pulsante As String)
         Dim b As Button = Casella(form, pulsante)
