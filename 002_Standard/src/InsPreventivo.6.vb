@@ -101,6 +101,8 @@ Partial Public Class InsPreventivo
 ' Else branch just exits.
 MyErrorHandler:
         If Err.Number <> Nothing Then
+            If readerStaff IsNot Nothing AndAlso Not readerStaff.IsClosed Then readerStaff.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & ControlChars.NewLine & "Contattare il Fornitore del Software per segnalare l'errore.")
             ' Time parts are not zero-padded, so 9:07 is logged as "9:7". Err.Erl is 0 unless the
             ' source has numbered lines.
