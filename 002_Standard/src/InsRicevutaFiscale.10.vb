@@ -10,7 +10,7 @@ Partial Public Class InsRicevutaFiscale
     Private Sub PrintDocument2_PrintPage(ByVal sender As System.Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument2.PrintPage
         ' Up to the next On Error, failures such as opening the connection or drawing the
         ' background image are ignored. After that point any error jumps to L0, skipping the rest
-        ' of the drawing, the HasMorePages setting and the connection close.
+        ' of the drawing and the HasMorePages setting.
         On Error Resume Next
         Dim ObjCmd As New OleDbCommand
         If objConnection.State = ConnectionState.Closed Then objConnection.Open()
@@ -45,7 +45,9 @@ Partial Public Class InsRicevutaFiscale
         ' When a logo is present, the business details go under it in 7 pt bold text, 10 units
         ' apart. Without a logo they start at the top in 11 pt bold text, 25 units apart.
         If System.IO.File.Exists(path) Then
-            e.Graphics.DrawImage(Image.FromFile(path), 40, 10, 200, 100)
+            Dim logo As Image = Image.FromFile(path)
+            e.Graphics.DrawImage(logo, 40, 10, 200, 100)
+            logo.Dispose()
 
             a = reader.Item(1).ToString
             e.Graphics.DrawString(a, Font9, Brushes.Black, 40, 111)
@@ -222,10 +224,10 @@ Partial Public Class InsRicevutaFiscale
                     ' kept. For example, 12,5 prints as "12,50" and 12 prints as "12,00".
                     appoggio1 = appoggio.Substring(0, appoggio.ToString.IndexOf(",") + 2)
                     If UBound(Split(tot, ",")) = 1 Then
-                        If appoggio1.LastIndexOf(",") = appoggio1.Length - 2 Then
+                        If appoggio.LastIndexOf(",") = appoggio.Length - 2 Then
                             d = 10
                             a = "0"
-                        ElseIf appoggio1.LastIndexOf(",") = appoggio1.Length - 1 Then
+                        ElseIf appoggio.LastIndexOf(",") = appoggio.Length - 1 Then
                             d = 20
                             a = "00"
                         Else
@@ -246,10 +248,10 @@ Partial Public Class InsRicevutaFiscale
                     appoggio = tot10.ToString
                     appoggio1 = appoggio.Substring(0, appoggio.ToString.IndexOf(",") + 2)
                     If UBound(Split(tot10, ",")) = 1 Then
-                        If appoggio1.LastIndexOf(",") = appoggio1.Length - 2 Then
+                        If appoggio.LastIndexOf(",") = appoggio.Length - 2 Then
                             d = 10
                             a = "0"
-                        ElseIf appoggio1.LastIndexOf(",") = appoggio1.Length - 1 Then
+                        ElseIf appoggio.LastIndexOf(",") = appoggio.Length - 1 Then
                             d = 20
                             a = "00"
                         Else
@@ -271,10 +273,10 @@ Partial Public Class InsRicevutaFiscale
                     appoggio = iiva2.ToString
                     appoggio1 = appoggio.Substring(0, appoggio.ToString.IndexOf(",") + 2)
                     If UBound(Split(iiva2, ",")) = 1 Then
-                        If appoggio1.LastIndexOf(",") = appoggio1.Length - 2 Then
+                        If appoggio.LastIndexOf(",") = appoggio.Length - 2 Then
                             d = 10
                             a = "0"
-                        ElseIf appoggio1.LastIndexOf(",") = appoggio1.Length - 1 Then
+                        ElseIf appoggio.LastIndexOf(",") = appoggio.Length - 1 Then
                             d = 20
                             a = "00"
                         Else
@@ -288,10 +290,10 @@ Partial Public Class InsRicevutaFiscale
                     appoggio = tot20.ToString
                     appoggio1 = appoggio.Substring(0, appoggio.ToString.IndexOf(",") + 2)
                     If UBound(Split(tot20, ",")) = 1 Then
-                        If appoggio1.LastIndexOf(",") = appoggio1.Length - 2 Then
+                        If appoggio.LastIndexOf(",") = appoggio.Length - 2 Then
                             d = 10
                             a = "0"
-                        ElseIf appoggio1.LastIndexOf(",") = appoggio1.Length - 1 Then
+                        ElseIf appoggio.LastIndexOf(",") = appoggio.Length - 1 Then
                             d = 20
                             a = "00"
                         Else
@@ -309,10 +311,10 @@ Partial Public Class InsRicevutaFiscale
                     appoggio = iiva3.ToString
                     appoggio1 = appoggio.Substring(0, appoggio.ToString.IndexOf(",") + 2)
                     If UBound(Split(iiva3, ",")) = 1 Then
-                        If appoggio1.LastIndexOf(",") = appoggio1.Length - 2 Then
+                        If appoggio.LastIndexOf(",") = appoggio.Length - 2 Then
                             d = 10
                             a = "0"
-                        ElseIf appoggio1.LastIndexOf(",") = appoggio1.Length - 1 Then
+                        ElseIf appoggio.LastIndexOf(",") = appoggio.Length - 1 Then
                             d = 20
                             a = "00"
                         Else
@@ -326,10 +328,10 @@ Partial Public Class InsRicevutaFiscale
                     appoggio = tot22.ToString
                     appoggio1 = appoggio.Substring(0, appoggio.ToString.IndexOf(",") + 2)
                     If UBound(Split(appoggio, ",")) = 1 Then
-                        If appoggio1.LastIndexOf(",") = appoggio1.Length - 2 Then
+                        If appoggio.LastIndexOf(",") = appoggio.Length - 2 Then
                             d = 10
                             a = "0"
-                        ElseIf appoggio1.LastIndexOf(",") = appoggio1.Length - 1 Then
+                        ElseIf appoggio.LastIndexOf(",") = appoggio.Length - 1 Then
                             d = 20
                             a = "00"
                         Else
@@ -346,10 +348,10 @@ Partial Public Class InsRicevutaFiscale
                     appoggio = iiva4.ToString
                     appoggio1 = appoggio.Substring(0, appoggio.ToString.IndexOf(",") + 2)
                     If UBound(Split(iiva4, ",")) = 1 Then
-                        If appoggio1.LastIndexOf(",") = appoggio1.Length - 2 Then
+                        If appoggio.LastIndexOf(",") = appoggio.Length - 2 Then
                             d = 10
                             a = "0"
-                        ElseIf appoggio1.LastIndexOf(",") = appoggio1.Length - 1 Then
+                        ElseIf appoggio.LastIndexOf(",") = appoggio.Length - 1 Then
                             d = 20
                             a = "00"
                         Else
@@ -370,10 +372,10 @@ Partial Public Class InsRicevutaFiscale
             appoggio = totfiltro.ToString
             appoggio1 = appoggio.Substring(0, appoggio.ToString.IndexOf(",") + 2)
             If UBound(Split(totfiltro, ",")) = 1 Then
-                If appoggio1.LastIndexOf(",") = appoggio1.Length - 2 Then
+                If appoggio.LastIndexOf(",") = appoggio.Length - 2 Then
                     d = 10
                     a = "0"
-                ElseIf appoggio1.LastIndexOf(",") = appoggio1.Length - 1 Then
+                ElseIf appoggio.LastIndexOf(",") = appoggio.Length - 1 Then
                     d = 20
                     a = "00"
                 Else
@@ -391,10 +393,10 @@ Partial Public Class InsRicevutaFiscale
 
             appoggio1 = appoggio.Substring(0, appoggio.ToString.IndexOf(",") + 2)
             If UBound(Split(ImponibileTotale, ",")) = 1 Then
-                If appoggio1.LastIndexOf(",") = appoggio1.Length - 2 Then
+                If appoggio.LastIndexOf(",") = appoggio.Length - 2 Then
                     d = 10
                     a = "0"
-                ElseIf appoggio1.LastIndexOf(",") = appoggio1.Length - 1 Then
+                ElseIf appoggio.LastIndexOf(",") = appoggio.Length - 1 Then
                     d = 20
                     a = "00"
                 Else
@@ -414,7 +416,7 @@ Partial Public Class InsRicevutaFiscale
             ' TextBox15-17. Multiplying by 1 forces the text to a number, and an empty box raises
             ' an error that jumps to L0.
             appoggio = IVA.ToString
-            appoggio = appoggio.Substring(0, IVA.ToString.IndexOf(",") + 2)
+            appoggio1 = appoggio.Substring(0, IVA.ToString.IndexOf(",") + 2)
             If UBound(Split(IVA, ",")) = 1 Then
                 If appoggio.LastIndexOf(",") = appoggio.Length - 2 Then
                     d = 10
@@ -438,10 +440,10 @@ Partial Public Class InsRicevutaFiscale
             appoggio = IMPONIBILE.ToString
             appoggio1 = appoggio.Substring(0, appoggio.ToString.IndexOf(",") + 2)
             If UBound(Split(IMPONIBILE, ",")) = 1 Then
-                If appoggio1.LastIndexOf(",") = appoggio1.Length - 2 Then
+                If appoggio.LastIndexOf(",") = appoggio.Length - 2 Then
                     d = 10
                     a = "0"
-                ElseIf appoggio1.LastIndexOf(",") = appoggio1.Length - 1 Then
+                ElseIf appoggio.LastIndexOf(",") = appoggio.Length - 1 Then
                     d = 20
                     a = "00"
                 Else
@@ -538,7 +540,7 @@ Partial Public Class InsRicevutaFiscale
             NumPagParziale = NumPagParziale + 1
         End If
 
-        ' The connection is closed only on the normal path.
+        ' The connection is closed here on the normal path, and again after L0 on any path.
         If objConnection.State = ConnectionState.Open Then objConnection.Close()
 L0:
         ' The error is shown to the user and appended to Error.log in the application folder, with
@@ -549,6 +551,14 @@ L0:
             System.IO.File.AppendAllText(Application.StartupPath + "\Error.log", DateTime.Now.Day.ToString + "/" + DateTime.Now.Month.ToString + "/" + DateTime.Now.Year.ToString + " Ora:" + CStr(DateTime.Now.Hour) + ":" + CStr(DateTime.Now.Minute) + " - Error Number: " + CStr(Err.Number) + " Line:" + CStr(Err.Erl) + " in Form " + Me.Name.ToString + " - Descrizione Tecnica: " + Err.Description + vbCrLf)
         Else
         End If
+        If reader IsNot Nothing AndAlso Not reader.IsClosed Then reader.Close()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
+        Font11.Dispose()
+        Font1.Dispose()
+        Font2.Dispose()
+        Font3.Dispose()
+        Font8.Dispose()
+        Font9.Dispose()
 
     End Sub
 
