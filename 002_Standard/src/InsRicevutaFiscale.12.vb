@@ -23,6 +23,7 @@ Partial Public Class InsRicevutaFiscale
                 NumPagine = Int(1 + ((DataGridView1.Rows.Count / 20) - 0.01))
             End If
 
+            If PrintPreviewDialog1 IsNot Nothing Then PrintPreviewDialog1.Dispose()
             PrintPreviewDialog1 = New PrintPreviewDialog
             PrintPreviewDialog1.Document = PrintDocument2
             ' When Principale.TextBox8 is empty, the document keeps its current printer.
@@ -62,6 +63,7 @@ Partial Public Class InsRicevutaFiscale
                 NumPagine = Int(1 + ((NumeroRighe / RigheAssegnatePerPagina) - 0.01))
             End If
 
+            If PrintPreviewDialog1 IsNot Nothing Then PrintPreviewDialog1.Dispose()
             PrintPreviewDialog1 = New PrintPreviewDialog
             PrintPreviewDialog1.Document = PrintDocument1
             If Principale.TextBox8.Text <> "" Then PrintPreviewDialog1.Document.PrinterSettings.PrinterName = Principale.TextBox8.Text
@@ -148,6 +150,8 @@ Ottieni:
         Exit Sub
 
 Gestione:
+        If objReader IsNot Nothing AndAlso Not objReader.IsClosed Then objReader.Close()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
         If Err.Number <> 0 Then
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
 
@@ -203,6 +207,8 @@ Ottieni:
         Exit Sub
 
 Gestione:
+        If objReader IsNot Nothing AndAlso Not objReader.IsClosed Then objReader.Close()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
         If Err.Number <> 0 Then
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
 
