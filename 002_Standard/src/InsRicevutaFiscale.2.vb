@@ -70,6 +70,8 @@ Partial Public Class InsRicevutaFiscale
 ' The normal path also falls through to here. Err.Number is 0 then, so nothing is shown or logged.
 ehm:
         If Err.Number <> 0 Then
+            If objReader IsNot Nothing AndAlso Not objReader.IsClosed Then objReader.Close()
+            If objConnection IsNot Nothing AndAlso objConnection.State <> ConnectionState.Closed Then objConnection.Close()
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbNewLine & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim NomeFileLog As String = Application.StartupPath & "\Error.log" 'Imposto il file di log
             System.IO.File.AppendAllText(NomeFileLog, DateTime.Now.Day.ToString + "/" + DateTime.Now.Month.ToString + "/" + DateTime.Now.Year.ToString + " Ora:" + Hour(DateTime.Now).ToString + ":" + Minute(DateTime.Now).ToString + " - Error Number: " + Err.Number.ToString + " Line:" + Err.Erl.ToString + " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " + Err.Description + vbNewLine)
@@ -97,6 +99,7 @@ ehm:
             ' An empty name leaves the default printer.
             If Principale.TextBox8.Text <> "" Then PrintPreviewDialog1.Document.PrinterSettings.PrinterName = Principale.TextBox8.Text 'seleziona la stamp. corretta
             PrintPreviewDialog1.ShowDialog()
+            PrintPreviewDialog1.Dispose()
         Else
             ' These fields persist between clicks, so they are reset to zero before every preview.
             STARTC = 0
@@ -110,9 +113,9 @@ ehm:
             Else
                 NumeroRighe = 0
                 For I = 0 To (DataGridView1.Rows.Count - 1)
-                    ' Each row counts as Int(length / 35) + 1 printed lines for column 3. For
-                    ' example, 34 characters is 1 line, 35 is 2 and 70 is 3.
-                    NumeroRighe = NumeroRighe + (Int(DataGridView1.Rows(I).Cells(3).Value.ToString.Length / 35) + 1)
+                    ' Each row counts as Int((length + 34) / 35) printed lines for column 3, at
+                    ' least 1. For example, 34 or 35 characters is 1 line, 36 is 2 and 71 is 3.
+                    NumeroRighe = NumeroRighe + Math.Max(1, Int((DataGridView1.Rows(I).Cells(3).Value.ToString.Length + 34) / 35))
                 Next
                 ' When no row wraps, the line total equals the row count and a page takes 20
                 ' lines. Any wrapping drops it to 14.
@@ -123,6 +126,7 @@ ehm:
             PrintPreviewDialog1.Document = PrintDocument1
             If Principale.TextBox8.Text <> "" Then PrintPreviewDialog1.Document.PrinterSettings.PrinterName = Principale.TextBox8.Text 'seleziona la stamp. corretta
             PrintPreviewDialog1.ShowDialog()
+            PrintPreviewDialog1.Dispose()
         End If
     End Sub
 End Class
