@@ -133,6 +133,12 @@ Errore:
         Else
 
         End If
+        If lettore IsNot Nothing AndAlso Not lettore.IsClosed Then
+            lettore.Close()
+        End If
+        If objConnection.State = ConnectionState.Open Then
+            objConnection.Close()
+        End If
 
     End Sub
     Private Sub RicIva()
