@@ -22,8 +22,9 @@ Partial Public Class InsRicevutaFiscale
         objCommand.Parameters.AddWithValue("?", txt)
         objReader = objCommand.ExecuteReader()
         ' Only the first matching row's value is shown.
-        objReader.Read()
-        TextBox13.Text = objReader.Item(0).ToString()
+        If objReader.Read() Then
+            TextBox13.Text = objReader.Item(0).ToString()
+        End If
         objReader.Close()
         If objConnection.State = ConnectionState.Open Then
             objConnection.Close()
