@@ -51,6 +51,7 @@ Public Class InsSbloccoDEMO
 ' Success also falls through here; Err.Number is then 0, so nothing is shown or logged.
 vediErrore:
         If Err.Number <> 0 Then
+            If objConnection.State <> ConnectionState.Closed Then objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbNewLine & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim strNomeFile As String
             ' indica il nome del percorso
