@@ -192,7 +192,7 @@ errorHandler:
             TextBox2.Text = TextBox2.Text.Replace("''", "'")
             ComboBox1.Text = ComboBox1.Text.Replace("''", "'")
         End If
-        If ComboBox1.Text = "Amministratore" Then
+        If ComboBox1.Text = "Amministratore" AndAlso ricontrollo = 0 Then
             TextBox1.Text = TextBox1.Text.Replace("'", "''")
             TextBox3.Text = TextBox3.Text.Replace("'", "''")
             Utente1 = "SELECT * FROM Utente WHERE (Nome='" & TextBox1.Text & "' AND [Password]='" & password & "')"
@@ -253,6 +253,12 @@ errorHandler:
         Me.Close()
 errorHandler:
         If (Err.Number) Then
+            If objConnection.State = ConnectionState.Open Then
+                objConnection.Close()
+            End If
+            If objConnection2.State = ConnectionState.Open Then
+                objConnection2.Close()
+            End If
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim logsub As String
             logsub = Application.StartupPath & "\Error.log"
