@@ -517,7 +517,7 @@ Partial Public Class InventarioMagazzini
 
                 ' This adds up quantities, so "N° Articoli" is the number of pieces, not the
                 ' number of rows. It sits outside the Try block.
-                FinaltoTot += DataGridView1.Rows(X).Cells(1).Value
+                If IsNumeric(DataGridView1.Rows(X).Cells(1).Value) Then FinaltoTot += DataGridView1.Rows(X).Cells(1).Value
 
             Next
 
@@ -589,6 +589,11 @@ Partial Public Class InventarioMagazzini
         End If
 
         If objConnection.State = ConnectionState.Closed Then objConnection.Open()
+
+        Font01.Dispose()
+        font02.Dispose()
+        font03.Dispose()
+        font04.Dispose()
 
     End Sub
 
