@@ -121,10 +121,11 @@ Public Class InventarioROL
                 Dim objReader6 As MySqlDataReader
                 objReader6 = objCommand6.ExecuteReader
 
-                ' The loop runs to the earlier count, not until Read returns False, so the select
-                ' must return at least as many rows as were counted.
+                ' The loop runs to the earlier count, and stops early if Read returns False
+                ' because the select returned fewer rows than were counted.
+                Try
                 For i As Integer = 0 To contatore - 1
-                    objReader6.Read()
+                    If Not objReader6.Read() Then Exit For
                     ProgressBar1.Value += 1
 
                     DataGridView1.Rows.Add(1)
@@ -152,8 +153,12 @@ Public Class InventarioROL
                     DataGridView1(16, DataGridView1.RowCount - 1).Value = objReader6(13)
                 Next
 
-
+                Finally
                 objReader6.Close()
+                If objConnection2.State = ConnectionState.Open Then
+                    objConnection2.Close()
+                End If
+                End Try
 
             Else
                 ' This also appears when the filter matches nothing, not only when the stock is
@@ -196,8 +201,9 @@ Public Class InventarioROL
                 Dim objReader6 As MySqlDataReader
                 objReader6 = objCommand6.ExecuteReader
 
+                Try
                 For i As Integer = 0 To contatore - 1
-                    objReader6.Read()
+                    If Not objReader6.Read() Then Exit For
                     ProgressBar1.Value += 1
                     DataGridView1.Rows.Add(1)
                     DataGridView1(0, DataGridView1.RowCount - 1).Value = objReader6(0)
@@ -220,7 +226,12 @@ Public Class InventarioROL
 
                 Next
 
+                Finally
                 objReader6.Close()
+                If objConnection2.State = ConnectionState.Open Then
+                    objConnection2.Close()
+                End If
+                End Try
             Else
                 MsgBox("Nessuna merce in magazzino.", MsgBoxStyle.Information)
             End If
@@ -232,13 +243,13 @@ Public Class InventarioROL
         ComboBox1.Items.Clear()
         ComboBox1.Items.Add("Tutti")
 
-        If objConnection2.State = ConnectionState.Closed Then
-            objConnection2.Open()
-        End If
         Dim contatore As Integer = 0
         Dim sqlC As String = ""
 
         Try
+            If objConnection2.State = ConnectionState.Closed Then
+                objConnection2.Open()
+            End If
             ' MySQL requires an alias on a derived table, hence the AS T1 suffix.
             sqlC = "SELECT Count(*) FROM (SELECT distinct(NomeLocale) FROM Table20OL" & IDRete & ") AS T1" & IDRete
             Dim objCommand3 As New MySql.Data.MySqlClient.MySqlCommand(sqlC, objConnection2)
@@ -270,9 +281,9 @@ Public Class InventarioROL
             objReader3 = objCommand3.ExecuteReader
 
 
-            ' As in RiempiTabella, the number of reads is fixed by the preceding count.
+            ' As in RiempiTabella, the reads stop at the preceding count or at the last row.
             For i As Integer = 0 To contatore - 1
-                objReader3.Read()
+                If Not objReader3.Read() Then Exit For
                 ComboBox1.Items.Add(objReader3(0).ToString)
             Next
             objReader3.Close()
