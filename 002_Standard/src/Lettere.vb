@@ -66,9 +66,9 @@ RIPETI:
                     StrDaScrivere = StrDaScrivere & N
                     GoTo ANCORA
                 End If
-                If StrDaScrivere.Length > x Then GoTo ANCORA
                 N = stringa.Substring(CC1, 1)
                 StrDaScrivere = StrDaScrivere & N
+                If StrDaScrivere.Length > x Then GoTo ANCORA
                 CC1 = CC1 + 1
                 GoTo RIPETI
             End If
@@ -81,7 +81,7 @@ ANCORA:
                 STR1 = RigaDaScivere & StrDaScrivere + " "
             End If
 
-            If CC1 + 1 > stringa.Length - 1 Then
+            If FimePag = 0 AndAlso CC1 + 1 > stringa.Length - 1 Then
                 RigaDaScivere = STR1.TrimEnd(" ")
             End If
 
@@ -139,6 +139,7 @@ ANCORA:
         ENDC = 0
         RIGHEfatte = 0
         RigaI = 0
+        NumPagParziale = 1
         If DataGridView3.Rows.Count = 0 Then
             NumPagine = 1
             NumeroRighe = 0
@@ -165,6 +166,7 @@ ANCORA:
 
         Dim CC1, FimePag As Integer
         Dim F6, F8, F10, F12, F14, F7B As Font
+        Dim MyReaderDFatte As OleDbDataReader = Nothing
         Dim Y As Integer
         Dim Stringa As String = ""
         Dim N As Integer = 0
@@ -182,7 +184,6 @@ ANCORA:
         If RIGHEfatte = 0 Then
             If CheckBox1.Checked = True Then
                 Dim cmddFAtte As OleDbCommand
-                Dim MyReaderDFatte As OleDbDataReader
                 cmddFAtte = New OleDbCommand("Select * FROM DatiFatture", objConnection)
                 MyReaderDFatte = cmddFAtte.ExecuteReader
                 MyReaderDFatte.Read()
@@ -193,7 +194,9 @@ ANCORA:
                 ' With a logo file, the company data goes in small type under the image. Without
                 ' it, larger type is used from the top.
                 If System.IO.File.Exists(PhotoRec) Then
-                    e.Graphics.DrawImage(System.Drawing.Image.FromFile(PhotoRec), 90, 50, 200, 100)
+                    Dim Logo As System.Drawing.Image = System.Drawing.Image.FromFile(PhotoRec)
+                    e.Graphics.DrawImage(Logo, 90, 50, 200, 100)
+                    Logo.Dispose()
                     Stringa = MyReaderDFatte.Item(1).ToString
                     e.Graphics.DrawString(Stringa, F7B, Brushes.Black, 90, 151)
                     Stringa = MyReaderDFatte.Item(2).ToString & "   N° " & MyReaderDFatte.Item(3).ToString
@@ -279,6 +282,7 @@ STOP1:
             NumPagParziale = NumPagParziale + 1
         End If
        
+        F6.Dispose() : F8.Dispose() : F10.Dispose() : F12.Dispose() : F14.Dispose() : F7B.Dispose()
         If objConnection.State = ConnectionState.Open Then objConnection.Close()
         Exit Sub
 
@@ -286,13 +290,16 @@ ERRORE:
         MsgBox("Unexpected error " & Err.Number.ToString & " in Form " & Name.ToString & vbCr & "Contattare il Fornitore del Software per segnalare l'errore.")
         ' WriteAllText replaces Error.log, so the file holds only the latest error.
         WriteAllText(Application.StartupPath & "\Error.log", Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Erl.ToString & " in Form " & Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
+        If MyReaderDFatte IsNot Nothing Then MyReaderDFatte.Close()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
+        F6.Dispose() : F8.Dispose() : F10.Dispose() : F12.Dispose() : F14.Dispose() : F7B.Dispose()
     End Sub
 
     Private Sub Lettere_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
         ' Company data is checked before the recipient is filled. With none, the user is offered
         ' the company data form and this window is closed.
         controlloDS()
-        RiempiDestinatario()
+        If Not Me.IsDisposed Then RiempiDestinatario()
     End Sub
 
     Private Sub RiempiDestinatario()
@@ -327,7 +334,7 @@ ERRORE:
             End If
         Else
             MsgBox("I dati del cliente sono stati rimossi dal Database!!!", MsgBoxStyle.Critical)
-            TextBox2.Text = " " & vbCr & " " & vbCr & " " & vbCr
+            TextBox4.Text = " " & vbCr & " " & vbCr & " " & vbCr
         End If
         If objConnection.State = ConnectionState.Open Then objConnection.Close()
         Exit Sub
