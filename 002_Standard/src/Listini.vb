@@ -19,6 +19,7 @@ Public Class Listini
     Dim Connessione As Boolean
     Public WithEvents TCP00 As New WebClient
     Dim NumeroVListini As Integer = 0
+    Dim NuovaVListini As Integer = 0
 #Region "Settings"
 
     Private Sub Listini_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
@@ -122,7 +123,10 @@ Public Class Listini
 
             End If
         Catch ex As Exception
-
+            Throw
+        Finally
+            connessioneA.Close()
+            connessioneB.Close()
         End Try
 
     End Sub
@@ -166,7 +170,10 @@ Public Class Listini
             If objConnection.State = ConnectionState.Open Then
                 objConnection.Close()
             End If
-            Me.Close()
+            MODVaggDB(NuovaVListini)
+            If Me.IsHandleCreated AndAlso Not Me.IsDisposed Then
+                Me.BeginInvoke(New MethodInvoker(AddressOf Me.Close))
+            End If
         ElseIf Connessione = True And (StatoInternet <> 81 And StatoInternet <> 18) Then
             MsgBox("Impossibile collegarsi al server." & Chr(13) & "Il computer è collegato ad una rete locale" & Chr(13) & "ma non ha acesso ad Internet." & Chr(13) & Chr(13) & "Stato Rete: " & StatoInternet, MsgBoxStyle.Critical)
         Else
@@ -307,7 +314,7 @@ downl_ERR:
             UrlContents = System.Text.Encoding.ASCII.GetString(myWebClient.DownloadData(New Uri(remoteUri)))
             li = UrlContents.Split(New String() {ControlChars.CrLf}, StringSplitOptions.RemoveEmptyEntries)
             If Me.NumeroVListini < Int(li(0).ToString) Then
-                MODVaggDB(Int(li(0).ToString))
+                NuovaVListini = Int(li(0).ToString)
                 Return True
             Else
                 Return False
