@@ -27,7 +27,8 @@ Public Class Manuale2
     End Sub
 
     Private Sub Manuale_Shown(sender As Object, e As EventArgs) Handles Me.Shown
-        TreeView1.SelectedNode.Name = "Nodo2"
+        Dim Trovati() As TreeNode = TreeView1.Nodes.Find("Nodo2", True)
+        If Trovati.Length > 0 Then TreeView1.SelectedNode = Trovati(0)
     End Sub
 
     ''' <summary>
@@ -200,8 +201,8 @@ Public Class Manuale2
                 Dim wrGETURL As WebClient
                 wrGETURL = New WebClient
 
-                ' The download is decoded as ASCII, so every byte above 127 becomes '?'.
-                Dim StringaDownload As String = System.Text.Encoding.ASCII.GetString(wrGETURL.DownloadData(New Uri(sURL)))
+                ' The download is decoded as UTF-8, so accented letters are kept.
+                Dim StringaDownload As String = System.Text.Encoding.UTF8.GetString(wrGETURL.DownloadData(New Uri(sURL)))
                 ' Only the first non-empty CRLF line is kept. An empty download leaves no Parte(0)
                 ' and falls into the Catch.
                 Dim Parte() As String = StringaDownload.Split(New String() {vbNewLine}, StringSplitOptions.RemoveEmptyEntries)
