@@ -290,12 +290,15 @@ Partial Public Class Marketing
             objReader4.Close()
 
             ' This picks the row whose column 0 equals the supplier ID of the goods.
+            Riga = -1
             For j = 0 To DataGridView6.Rows.Count - 1
                 If DataGridView6.Rows(j).Cells(0).Value = Fornitore Then
                     Riga = j
                 End If
 
             Next
+
+            If Riga < 0 Then Continue For
 
             ' Movements of goods with supplier -1 are left out of the totals, as are movements
             ' whose type box is unticked.
@@ -456,11 +459,10 @@ Partial Public Class Marketing
                     ' same second.
                     File.Copy(Application.StartupPath & "\Files\Bianco.xlsx", FolderBrowserDialog1.SelectedPath & "\" & NomeFile)
 
-                    RiempiFileXLSX(FolderBrowserDialog1.SelectedPath & "\" & NomeFile)
-
-                    ' Only opening the finished file is guarded, and the message reports a failure
-                    ' to launch it.
+                    ' Filling the workbook and opening it are guarded, and the message reports a
+                    ' failure of either.
                     Try
+                        RiempiFileXLSX(FolderBrowserDialog1.SelectedPath & "\" & NomeFile)
                         System.Diagnostics.Process.Start(FolderBrowserDialog1.SelectedPath & "\" & NomeFile)
                     Catch ex As Exception
                         MsgBox("Problema nella creazione del file!", MsgBoxStyle.Critical)
