@@ -97,6 +97,7 @@ Partial Public Class Marketing
             xlApp = Nothing
             xlWorkBook = Nothing
             xldFoglio = Nothing
+            Throw
         End Try
     End Sub
 
