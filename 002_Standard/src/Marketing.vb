@@ -91,6 +91,7 @@ Partial Public Class Marketing
             oReaderMerci = oCommMerci.ExecuteReader
             oReaderMerci.Read()
             NumeroMerci = oReaderMerci(0)
+            oReaderMerci.Close()
 
 
             If NumeroMerci > 0 Then
@@ -206,7 +207,7 @@ Partial Public Class Marketing
                     SumVintiOPPReader.Close()
 
                 Next
-                ReaderMerce.Read()
+                ReaderMerce.Close()
 
             End If
 
@@ -353,6 +354,10 @@ Partial Public Class Marketing
 
                 For i As Integer = 1 To NumeroMagazzini
                     ReaderComm.Read()
+                    Dim IdMagazzino As Integer = ReaderComm(0)
+                    If NomeMagazzino Is Nothing OrElse NomeMagazzino.Length <= IdMagazzino Then
+                        ReDim Preserve NomeMagazzino(IdMagazzino)
+                    End If
                     StringaSQL = "SELECT NOME FROM Magazzino WHERE ID=" & ReaderComm(0)
                     CommandName = New OleDbCommand(StringaSQL, objConnection)
                     ReaderName = CommandName.ExecuteReader()
@@ -360,9 +365,9 @@ Partial Public Class Marketing
                     Try
                         ' Any failure reading the name, such as no Magazzino row for that ID,
                         ' stores "Sconosciuto".
-                        NomeMagazzino(i) = ReaderName(0)
+                        NomeMagazzino(IdMagazzino) = ReaderName(0)
                     Catch ex As Exception
-                        NomeMagazzino(i) = "Sconosciuto"
+                        NomeMagazzino(IdMagazzino) = "Sconosciuto"
                     End Try
 
                     ReaderName.Close()
@@ -426,7 +431,7 @@ Partial Public Class Marketing
                 If CheckBox1.Checked Then
                     ' With CheckBox1 ticked, only movements dated between the two pickers count,
                     ' and both ends are inclusive.
-                    StringaSQL = "SELECT SUM(Quantita) FROM Movimenti WHERE Merce=" & oReader(0) & " AND Tipologia='CARICO' AND (Data>=#" & DateTimePicker1.Value & "# AND DATA<=#" & DateTimePicker2.Value & "#)"
+                    StringaSQL = "SELECT SUM(Quantita) FROM Movimenti WHERE Merce=" & oReader(0) & " AND Tipologia='CARICO' AND (Data>=#" & DateTimePicker1.Value.ToString("MM\/dd\/yyyy", System.Globalization.CultureInfo.InvariantCulture) & "# AND DATA<=#" & DateTimePicker2.Value.ToString("MM\/dd\/yyyy", System.Globalization.CultureInfo.InvariantCulture) & "#)"
                 Else
                     StringaSQL = "SELECT SUM(Quantita) FROM Movimenti WHERE Merce=" & oReader(0) & " AND Tipologia='CARICO'"
                 End If
@@ -449,7 +454,7 @@ Partial Public Class Marketing
                 ' so ScaricoTotale repeats CaricoTotale.
                 If RadioButton1.Checked Then
                     If CheckBox1.Checked Then
-                        StringaSQL = "SELECT SUM(Qta) FROM StatCli WHERE IDMerce=" & oReader(0) & " AND (Data>=#" & DateTimePicker1.Value & "# AND DATA<=#" & DateTimePicker2.Value & "#)"
+                        StringaSQL = "SELECT SUM(Qta) FROM StatCli WHERE IDMerce=" & oReader(0) & " AND (Data>=#" & DateTimePicker1.Value.ToString("MM\/dd\/yyyy", System.Globalization.CultureInfo.InvariantCulture) & "# AND DATA<=#" & DateTimePicker2.Value.ToString("MM\/dd\/yyyy", System.Globalization.CultureInfo.InvariantCulture) & "#)"
 
                     Else
                         StringaSQL = "SELECT SUM(Qta) FROM StatCli WHERE IDMerce=" & oReader(0) & ""
@@ -459,7 +464,7 @@ Partial Public Class Marketing
 
                 If RadioButton2.Checked Then
                     If CheckBox1.Checked Then
-                        StringaSQL = "SELECT SUM(Quantita) FROM Movimenti WHERE Merce=" & oReader(0) & " AND Tipologia='SCARICO' AND (Data>=#" & DateTimePicker1.Value & "# AND DATA<=#" & DateTimePicker2.Value & "#)"
+                        StringaSQL = "SELECT SUM(Quantita) FROM Movimenti WHERE Merce=" & oReader(0) & " AND Tipologia='SCARICO' AND (Data>=#" & DateTimePicker1.Value.ToString("MM\/dd\/yyyy", System.Globalization.CultureInfo.InvariantCulture) & "# AND DATA<=#" & DateTimePicker2.Value.ToString("MM\/dd\/yyyy", System.Globalization.CultureInfo.InvariantCulture) & "#)"
                     Else
                         StringaSQL = "SELECT SUM(Quantita) FROM Movimenti WHERE Merce=" & oReader(0) & " AND Tipologia='SCARICO'"
 
