@@ -350,6 +350,13 @@ Partial Public Class ModDDT
                 IO.File.AppendAllText(Application.StartupPath & "\Error.log", DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - " & "Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
                 Exit Sub
             End If
+        Finally
+            If objDataReader IsNot Nothing AndAlso Not objDataReader.IsClosed Then objDataReader.Close()
+            If objDataReader1 IsNot Nothing AndAlso Not objDataReader1.IsClosed Then objDataReader1.Close()
+            If objDataReader2 IsNot Nothing AndAlso Not objDataReader2.IsClosed Then objDataReader2.Close()
+            If objConnection.State = ConnectionState.Open Then
+                objConnection.Close()
+            End If
         End Try
     End Sub
 
@@ -376,6 +383,7 @@ Partial Public Class ModDDT
             PrintPreviewDialog1.Document.PrinterSettings.PrinterName = Principale.TextBox8.Text
         End If
         PrintPreviewDialog1.ShowDialog()
+        PrintPreviewDialog1.Dispose()
     End Sub
 
     Private Sub ComboBox3_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles ComboBox3.KeyPress
