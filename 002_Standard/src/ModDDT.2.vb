@@ -119,6 +119,10 @@ Errore:
          "Contattare il Fornitore del Software per segnalare l'errore.")
         File.AppendAllText(Application.StartupPath & "\Error.log", Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbNewLine)
 
+        If myReader1 IsNot Nothing AndAlso Not myReader1.IsClosed Then myReader1.Close()
+        If myReader5 IsNot Nothing AndAlso Not myReader5.IsClosed Then myReader5.Close()
+        If myReader4 IsNot Nothing AndAlso Not myReader4.IsClosed Then myReader4.Close()
+        If objConnection IsNot Nothing AndAlso objConnection.State = ConnectionState.Open Then objConnection.Close()
         Exit Sub
     End Sub
 
@@ -138,5 +142,6 @@ Errore:
         ' An empty TextBox8 leaves the default printer in place.
         If Principale.TextBox8.Text <> "" Then PrintPreviewDialog1.Document.PrinterSettings.PrinterName = Principale.TextBox8.Text
         PrintPreviewDialog1.ShowDialog()
+        PrintPreviewDialog1.Dispose()
     End Sub
 End Class
