@@ -48,6 +48,9 @@ errorHandler:
             ' The date and time parts are written without zero padding, so hour 9 and minute 7
             ' appear as "9:7".
             File.AppendAllText(Application.StartupPath & "\Error.log", Date.Now.Day.ToString() + "/" + Date.Now.Month.ToString() + "/" + Date.Now.Year.ToString + " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " + Me.Name.ToString & " - Descrizione Tecnica: " + Err.Description & vbCrLf)
+            If main IsNot Nothing AndAlso Not main.IsClosed Then main.Close()
+            If dr IsNot Nothing AndAlso Not dr.IsClosed Then dr.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             ' Resume clears the error and leaves through ExitHandler.
             Resume ExitHandler
         End If
@@ -87,6 +90,9 @@ ExitHandler:
         Exit Sub
 errorHandler:
         If Err.Number <> 0 Then
+            If main IsNot Nothing AndAlso Not main.IsClosed Then main.Close()
+            If dr IsNot Nothing AndAlso Not dr.IsClosed Then dr.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf + _
             "Contattare il Fornitore del Software per segnalare l'errore.")
             File.AppendAllText(Application.StartupPath & "\Error.log", Date.Now.Day.ToString() + "/" + Date.Now.Month.ToString() + "/" + Date.Now.Year.ToString + " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " + Me.Name.ToString & " - Descrizione Tecnica: " + Err.Description & vbCrLf)
