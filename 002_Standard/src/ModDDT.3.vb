@@ -92,7 +92,9 @@ Partial Public Class ModDDT
         ' With a logo, the header is printed in small type under the 200x100 image. Without
         ' one, it is printed in larger bold type at the top.
         If System.IO.File.Exists(Percorso) Then
-            e.Graphics.DrawImage(Image.FromFile(Percorso), 40, 10, 200, 100)
+            Dim logo As Image = Image.FromFile(Percorso)
+            e.Graphics.DrawImage(logo, 40, 10, 200, 100)
+            logo.Dispose()
             stringa = lettori(1).ToString
             e.Graphics.DrawString(stringa, myFont5, Brushes.Black, 40, 111)
             stringa = lettori(2).ToString & "   N° " & lettori(3).ToString
@@ -517,6 +519,16 @@ errore:
         Else
             'No error occured... Proceed as normal
         End If
+
+        If lettori IsNot Nothing AndAlso Not lettori.IsClosed Then lettori.Close()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
+
+        If myFont IsNot Nothing Then myFont.Dispose()
+        If myFont1 IsNot Nothing Then myFont1.Dispose()
+        If myFont2 IsNot Nothing Then myFont2.Dispose()
+        If myFont3 IsNot Nothing Then myFont3.Dispose()
+        If myFont4 IsNot Nothing Then myFont4.Dispose()
+        If myFont5 IsNot Nothing Then myFont5.Dispose()
 
     End Sub
 
