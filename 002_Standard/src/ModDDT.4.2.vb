@@ -62,6 +62,8 @@ Partial Public Class ModDDT
         Dim qecc2 As OleDbDataReader
         Dim qeccdoc As Integer
 
+        On Error GoTo gestioneerrore
+
         ecccampoa2 = ""
         clientecognome = ""
         fornitore = ""
@@ -159,7 +161,9 @@ Partial Public Class ModDDT
         inserisci1 = New OleDbCommand("SELECT count(*) FROM Fornitori WHERE ID=" & CLIENTE(ComboBox1.SelectedIndex) & "", objConnection)
         cercaclienti = inserisci1.ExecuteReader
         cercaclienti.Read()
-        If cercaclienti(0) = 1 And CheckBox2.Checked = True Then
+        Dim contaclienti As Object = cercaclienti(0)
+        cercaclienti.Close()
+        If contaclienti = 1 And CheckBox2.Checked = True Then
 
             inserisci1 = New OleDbCommand("SELECT * FROM Fornitori WHERE ID=" & CLIENTE(ComboBox1.SelectedIndex) & "", objConnection)
             ricevi = inserisci1.ExecuteReader
@@ -284,8 +288,8 @@ Partial Public Class ModDDT
             End If
             inserisci = New OleDbCommand("INSERT INTO ContenutoDDT (Fattura,Descrizione,Un,Quantità,PrezzoUni,AliquotaIVA,Sconto,CODICE) VALUES (?,?,?,?,?,?,?,?)", objConnection)
             inserisci.Parameters.AddWithValue("?", num)
-            inserisci.Parameters.AddWithValue("?", caratteri)
-            inserisci.Parameters.AddWithValue("?", codice101)
+            inserisci.Parameters.AddWithValue("?", If(caratteri, ""))
+            inserisci.Parameters.AddWithValue("?", If(codice101, ""))
             inserisci.Parameters.AddWithValue("?", If(unagg, ""))
             inserisci.Parameters.AddWithValue("?", If(prezzoagg, ""))
             inserisci.Parameters.AddWithValue("?", CStr(iva))
@@ -372,6 +376,7 @@ fineesci:
         End If
         ' # # # # # # # # # # # # # # # # # # # # # # # # # # # # # # # # # # # FINE Salva la fattura 
 
+gestioneerrore:
         If Err.Number <> 0 Then
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             ' Dettaglio dell'errore inviato in append ad un file. 
@@ -379,6 +384,9 @@ fineesci:
             Dim fileToAppend2 As String = System.Windows.Forms.Application.StartupPath & "\" & "Error.log"
             Dim descrizione2 As String = System.DateTime.Now.Day.ToString & "/" & System.DateTime.Now.Month.ToString & "/" & System.DateTime.Now.Year.ToString & " Ora:" & System.DateTime.Now.Hour & ":" & System.DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf
             System.IO.File.AppendAllText(fileToAppend2, descrizione2)
+            If objConnection.State = ConnectionState.Open Then
+                objConnection.Close()
+            End If
         End If
 
     End Sub
@@ -391,8 +399,8 @@ fineesci:
 
     Private Sub TextBox15_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
 
-        If TextBox12.Text = "0,00" Then
-            TextBox12.Text = ""
+        If TextBox15.Text = "0,00" Then
+            TextBox15.Text = ""
         End If
 
     End Sub
@@ -405,8 +413,8 @@ fineesci:
 
     Private Sub TextBox16_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
 
-        If TextBox12.Text = "0,00" Then
-            TextBox12.Text = ""
+        If TextBox16.Text = "0,00" Then
+            TextBox16.Text = ""
         End If
 
     End Sub
@@ -419,8 +427,8 @@ fineesci:
 
     Private Sub TextBox17_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
 
-        If TextBox12.Text = "0,00" Then
-            TextBox12.Text = ""
+        If TextBox17.Text = "0,00" Then
+            TextBox17.Text = ""
         End If
 
     End Sub
