@@ -92,7 +92,7 @@ Partial Public Class ModDDT
                     TotaleRiga = Math.Round(((importo + (importo - (sconto2 / sconto)) * Iva / 100) * sconto - sconto2), 2, MidpointRounding.AwayFromZero)
                     DataGridView1.Rows(k).Cells(8).Value = TotaleRiga
                 Else
-                    Dim Percentuale As Integer
+                    Dim Percentuale As Integer = 0
                     Dim casoconsconto = DataGridView1.Rows(k).Cells(6).Value.ToString
                     If casoconsconto = "Esente" Then
                         Percentuale = 0
@@ -150,6 +150,9 @@ Partial Public Class ModDDT
 ' Any runtime error in the body lands here. The user sees the error number, and the same details
 ' are appended to Error.log in the application folder.
 errHandler:
+        If IDReader IsNot Nothing AndAlso Not IDReader.IsClosed Then IDReader.Close()
+        If Reader IsNot Nothing AndAlso Not Reader.IsClosed Then Reader.Close()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
         If Err.Number Then
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & _
             "Contattare il Fornitore del Software per segnalare l'errore.")
@@ -213,6 +216,9 @@ errHandler:
         End If
         Exit Sub
 errHandler:
+        If IDReader IsNot Nothing AndAlso Not IDReader.IsClosed Then IDReader.Close()
+        If Read IsNot Nothing AndAlso Not Read.IsClosed Then Read.Close()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
         If Err.Number Then
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & _
             "Contattare il Fornitore del Software per segnalare l'errore.")
@@ -274,6 +280,7 @@ errHandler:
 
     Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
         ' TextBox12 must hold a number, because this conversion has no error handler.
+        If TextBox12.Text = "" Then Exit Sub
         Dim Importo As Double = TextBox12.Text
         Dim casoconiva As String = ComboBox3.Text
         Dim Percentuale As Integer
