@@ -161,6 +161,10 @@ errore1:
         ' This label is also reached by falling through after a successful load. Err.Number is
         ' then 0, so nothing is reported.
         If Err.Number <> 0 Then
+            If Rs2 IsNot Nothing AndAlso Not Rs2.IsClosed Then Rs2.Close()
+            If Righe IsNot Nothing AndAlso Not Righe.IsClosed Then Righe.Close()
+            If Rs3 IsNot Nothing AndAlso Not Rs3.IsClosed Then Rs3.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             ''ESEGUO IL LOG SU FILE DEGLI ERRORI
             Dim fileErrori As String = Application.StartupPath & "\Error.log"
@@ -254,6 +258,9 @@ errore1:
         End If
 errore:
         If Err.Number <> 0 Then
+            If Rs2 IsNot Nothing AndAlso Not Rs2.IsClosed Then Rs2.Close()
+            If Rs IsNot Nothing AndAlso Not Rs.IsClosed Then Rs.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             ''ESEGUO IL LOG SU FILE DEGLI ERRORI
             Dim fileErrori As String = Application.StartupPath & "\Error.log"
@@ -341,7 +348,8 @@ errore:
 
     Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
         If TextBox12.Text = "" Then Exit Sub
-        Dim A As Double = TextBox12.Text
+        Dim A As Double
+        If Not Double.TryParse(TextBox12.Text, A) Then Exit Sub
         Dim Combo11 As Integer
         Dim B As String = ComboBox3.Text
         Select Case B
