@@ -136,6 +136,8 @@ errorehandler:
 
 errorehandler:
         If Err.Number <> 0 Then
+            If objReader IsNot Nothing AndAlso Not objReader.IsClosed Then objReader.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitori del Software per segnalare l'errore.")
             Dim logFile As String = System.Windows.Forms.Application.StartupPath & "\Error.log"
             File.AppendAllText(logFile, Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbNewLine)
@@ -160,6 +162,7 @@ errorehandler:
 
         If ComboBox5.Text.Length = 12 Then
             For i = 1 To 12
+                If ComboBox5.Text(i - 1) < "0"c Or ComboBox5.Text(i - 1) > "9"c Then Return 0
                 arrBarcode(i) = Int(ComboBox5.Text(i - 1).ToString)
             Next
             ' Positions 1, 3 … 11 weigh 3, and the check digit is what brings the total to a
@@ -202,6 +205,7 @@ errorehandler:
 
         If ComboBox5.Text.Length = 13 Then
             For i = 1 To 13
+                If ComboBox5.Text(i - 1) < "0"c Or ComboBox5.Text(i - 1) > "9"c Then Return 0
                 arrBarcode(i) = Int(ComboBox5.Text(i - 1).ToString)
             Next
             somma1 = arrBarcode(1) + arrBarcode(3) + arrBarcode(5) + arrBarcode(7) + arrBarcode(9) + arrBarcode(11)
