@@ -85,8 +85,9 @@ Partial Public Class ModFattura
         Dim ModificaTipo As String
         Dim MyConnectionStringCF As String = "Data Source=" + Principale.TextBoxDominioFatture.Text + ";" + "Database=" + Principale.TextBoxDataBaseFatture.Text + ";" + "User=" + Principale.TextBoxUserFatture.Text + ";" + "Password=" + Principale.TextBoxPassFatture.Text + ";" + "Connect Timeout=30;"
         Dim SqlConnectionCF As New MySqlConnection(MyConnectionStringCF)
-        ' Any failure below jumps to ERRORIUVC. No transaction is used, so rows written before the
-        ' failure stay in the database.
+        Dim TransazioneCF As MySqlTransaction = Nothing
+        ' Any failure below jumps to ERRORIUVC. The writes run in one transaction, which is rolled
+        ' back there, so rows written before the failure do not stay in the database.
         On Error GoTo ERRORIUVC '<------------- GESTIONE ERRORI
         MyStrRighe = ""
         Manipolazione1 = ""
@@ -104,6 +105,7 @@ Partial Public Class ModFattura
         If SqlConnectionCF.State = ConnectionState.Closed Then
             SqlConnectionCF.Open()
         End If
+        TransazioneCF = SqlConnectionCF.BeginTransaction()
         ' These conversions raise an error before any INSERT if the text is not an integer, so
         ' nothing is written in that case.
         VMynumerofatt = TextBox1.Text
@@ -232,10 +234,11 @@ Partial Public Class ModFattura
         Next i
 
         ' -------------------------------------------------------------------------------------
-        ' CALCOLO SULLA CLAUSOLA MAX DELL'ULTIMA FATTURA INSERIMENTO SERIE CHIAVE
-        mystringa = "SELECT max(ID) FROM Fatture WHERE Circuito=@Circuito"
+        ' RECUPERO DELL'ID DELLA FATTURA INSERITA PER LA SERIE CHIAVE
+        mystringa = "SELECT ID FROM Fatture WHERE ID=@ID AND Circuito=@Circuito"
 
         mycommand = New MySqlCommand(mystringa, SqlConnectionCF)
+        mycommand.Parameters.AddWithValue("@ID", Fattura)
         mycommand.Parameters.AddWithValue("@Circuito", Principale.TextBoxCircuitoFatture.Text)
         myread = mycommand.ExecuteReader()
         myread.Read()
@@ -288,6 +291,7 @@ Partial Public Class ModFattura
             mycommand.Parameters.AddWithValue("@Circuito", Principale.TextBoxCircuitoFatture.Text)
             adapter = mycommand.ExecuteScalar
         End If
+        TransazioneCF.Commit()
         If SqlConnectionCF.State = ConnectionState.Open Then
             SqlConnectionCF.Close()
         End If
@@ -303,6 +307,10 @@ ERRORIUVC:
             dirapplicazione = Application.StartupPath + "\Error.log"
             ' Day, month, hour and minute are written without zero padding.
             IO.File.AppendAllText(dirapplicazione, DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number.ToString & " Line:" & Err.Erl.ToString & " in Form " & Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
+            On Error Resume Next
+            If myread IsNot Nothing Then myread.Close()
+            If TransazioneCF IsNot Nothing Then TransazioneCF.Rollback()
+            SqlConnectionCF.Close()
         Else
 
         End If
@@ -348,6 +356,10 @@ ERRORIUVC:
             Dim dirapplicazione As String = ""
             dirapplicazione = Application.StartupPath + "\Error.log"
             IO.File.AppendAllText(dirapplicazione, DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number.ToString & " Line:" & Err.Erl.ToString & " in Form " & Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
+        Finally
+            If SqlConnectionCF.State = ConnectionState.Open Then
+                SqlConnectionCF.Close()
+            End If
         End Try
     End Sub
 
