@@ -85,7 +85,9 @@ Partial Public Class ModFattura
         strSQL = "SELECT * FROM SistemaTSOpzioni Order By ID Desc"
 
         Dim objcommand = New OleDb.OleDbCommand(strSQL, objConnection)
-        Dim objReader As OleDbDataReader = objcommand.ExecuteReader
+        Dim objReader As OleDbDataReader = Nothing
+        Try
+        objReader = objcommand.ExecuteReader
         objReader.Read()
 
         ComboBox11.Items.Add("  ")
@@ -104,10 +106,12 @@ Partial Public Class ModFattura
         If objReader(10) = 1 Then ComboBox11.Items.Add("PI")
         If objReader(11) = 1 Then ComboBox11.Items.Add("IC")
 
-        objReader.Close()
+        Finally
+        If objReader IsNot Nothing Then objReader.Close()
         If objConnection.State = ConnectionState.Open Then
             objConnection.Close()
         End If
+        End Try
 
         ' Defaults to the blank entry, so applying without a choice only removes an existing tag.
         ComboBox11.SelectedItem = "  "
