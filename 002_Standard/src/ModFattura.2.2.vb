@@ -38,6 +38,10 @@ Partial Public Class ModFattura
 si: Dim NomeForm As String = ""
         Dim NumeroErrore As String = ""
         If Err.Number <> 0 Then
+            If REread IsNot Nothing Then REread.Close()
+            If objConnection.State = ConnectionState.Open Then
+                objConnection.Close()
+            End If
             Dim newArray() As String = {"Unexpected error", Err.Number.ToString, " in Form ", Me.Name.ToString, vbCrLf + "Contattare il Fornitore del Software per segnalare l'errore."}
             MsgBox(String.Concat(newArray))
             Dim written As String = Application.StartupPath & "\Error.log"
@@ -74,6 +78,7 @@ si: Dim NomeForm As String = ""
     ''' them.
     ''' </summary>
     Private Sub emettifattura()
+        On Error GoTo errore
 
         Dim DatiFatture As String = ""
         Dim ORAadd As String = ""
@@ -497,6 +502,9 @@ si: Dim NomeForm As String = ""
 errore: Dim NomeForm As String = ""
         Dim NumeroErrore As String = ""
         If Err.Number <> 0 Then
+            If objConnection.State = ConnectionState.Open Then
+                objConnection.Close()
+            End If
             Dim newArray() As String = {"Unexpected error", Err.Number.ToString, " in Form ", Me.Name.ToString, vbCrLf + "Contattare il Fornitore del Software per segnalare l'errore."}
             MsgBox(String.Concat(newArray))
             Dim written As String = Application.StartupPath & "\Error.log"
@@ -517,10 +525,10 @@ errore: Dim NomeForm As String = ""
     End Sub
 
     Private Sub TextBox15_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
-        ' TextBox12 is cleared only while it shows exactly "0,00", so a value the user has typed
+        ' TextBox15 is cleared only while it shows exactly "0,00", so a value the user has typed
         ' stays.
-        If (TextBox12.Text = "0,00") Then
-            TextBox12.Text = ""
+        If (TextBox15.Text = "0,00") Then
+            TextBox15.Text = ""
         End If
     End Sub
 
