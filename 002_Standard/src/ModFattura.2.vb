@@ -164,6 +164,9 @@ errore:
         Exit Sub
 errore:
 
+        If oldreader IsNot Nothing AndAlso Not oldreader.IsClosed Then oldreader.Close()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
+
         If Err.Number <> 0 Then
 
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
@@ -281,6 +284,11 @@ errore:
         Exit Sub
 errore:
 
+        If oldreader0 IsNot Nothing AndAlso Not oldreader0.IsClosed Then oldreader0.Close()
+        If oldreader1 IsNot Nothing AndAlso Not oldreader1.IsClosed Then oldreader1.Close()
+        If oldreader2 IsNot Nothing AndAlso Not oldreader2.IsClosed Then oldreader2.Close()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
+
         If Err.Number <> 0 Then
 
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
@@ -327,6 +335,7 @@ errore:
                     NumPagine = Int(1 + (DataGridView1.Rows.Count / 20 - 0.01))
 
                 End If
+                If PrintPreviewDialog1 IsNot Nothing Then PrintPreviewDialog1.Dispose()
                 PrintPreviewDialog1 = New PrintPreviewDialog
                 PrintPreviewDialog1.Document = PrintDocument2
                 ' If the printer name is empty, the document keeps its default printer.
@@ -372,6 +381,7 @@ errore:
                     ' at 14 per page give Int(1 + 1.07 - 0.01) = 2 pages.
                     NumPagine = Int(1 + (NumeroRighe / RigheAssegnatePerPagina - 0.01))
                 End If
+                If PrintPreviewDialog1 IsNot Nothing Then PrintPreviewDialog1.Dispose()
                 PrintPreviewDialog1 = New PrintPreviewDialog
                 PrintPreviewDialog1.Document = PrintDocument1
                 If Principale.TextBox8.Text <> "" Then
