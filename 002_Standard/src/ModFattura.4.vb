@@ -87,6 +87,9 @@ Partial Public Class ModFattura
         End If
         Exit Sub
 L0:
+        If (objConnection.State = ConnectionState.Open) Then
+            objConnection.Close()
+        End If
         ' Any failure jumps here. The user sees the error number, and a line with date, time,
         ' error number and description is appended to Error.log in the startup folder.
         If (Err.Number <> 0) Then
@@ -133,6 +136,9 @@ L0:
         End If
         Exit Sub
 L0:
+        If (objConnection.State = ConnectionState.Open) Then
+            objConnection.Close()
+        End If
         If (Err.Number <> 0) Then
             MsgBox("Unexpected error" + Err.Number.ToString + " in Form " + Me.Name.ToString + vbCrLf + "Contattare il Fornitore del Software per segnalare l'errore.")
             File.AppendAllText(Application.StartupPath & "\Error.log", DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
