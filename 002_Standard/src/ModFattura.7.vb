@@ -454,6 +454,9 @@ errore:
         End If
         Exit Sub
 errore:
+        If objConnection.State = ConnectionState.Open Then
+            objConnection.Close()
+        End If
         If Err.Number <> 0 Then
             MsgBox("Unexpected error" & "" & Err.Number.ToString & " in Form " & Name.ToString & vbCrLf & _
                    "Contattare il Fornitore del Software per segnalare l'errore.")
@@ -474,12 +477,12 @@ errore:
         ' Unlike the other routines this uses Try/Catch, so a missing IvaFatture row or a failed
         ' read never reaches riempifattura's error handler. The four rates fall back to
         ' FIVA1-FIVA4 instead.
+        Dim objReader0 As OleDbDataReader = Nothing
         Try
             Dim sSQL As String
 
             sSQL = "SELECT iva1,iva2,iva3,iva4 FROM IvaFatture WHERE IDfattura=" & IDF & ""
             Dim objCommand0 As OleDbCommand
-            Dim objReader0 As OleDbDataReader
             objCommand0 = New OleDbCommand(sSQL, objConnection)
             objReader0 = objCommand0.ExecuteReader()
             objReader0.Read()
@@ -493,6 +496,9 @@ errore:
             Me.riempiiva(objReader0.Item(0), objReader0.Item(1), objReader0.Item(2), objReader0.Item(3))
             objReader0.Close()
         Catch ex As Exception
+            If objReader0 IsNot Nothing AndAlso Not objReader0.IsClosed Then
+                objReader0.Close()
+            End If
 
             DataGridView2.Rows(0).Cells(1).Value = FIVA1 & "%"
             DataGridView2.Rows(1).Cells(1).Value = FIVA2 & "%"
