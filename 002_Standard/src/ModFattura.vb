@@ -237,6 +237,7 @@ errGestione:
     Private Sub riempianni()
         On Error GoTo errGestione
         Dim objCmdSelect As New OleDbCommand()
+        Dim objReader_anni As OleDbDataReader = Nothing
         If objConnection.State = ConnectionState.Closed Then
             objConnection.Open()
         End If
@@ -261,7 +262,7 @@ errGestione:
             query = "SELECT Anno FROM (SELECT DISTINCT Anno FROM Fatture WHERE Numerazione=?)"
             Dim objCommandAnni As New OleDbCommand(query, objConnection)
             objCommandAnni.Parameters.AddWithValue("?", ComboBox10.Text)
-            Dim objReader_anni As OleDbDataReader = objCommandAnni.ExecuteReader()
+            objReader_anni = objCommandAnni.ExecuteReader()
 
             For i As Integer = 0 To num - 1
                 objReader_anni.Read()
@@ -279,10 +280,16 @@ errGestione:
             ComboBox1.Enabled = False
         End If
 
+errGestione:
+        If objReader_Countiva IsNot Nothing AndAlso Not objReader_Countiva.IsClosed Then
+            objReader_Countiva.Close()
+        End If
+        If objReader_anni IsNot Nothing AndAlso Not objReader_anni.IsClosed Then
+            objReader_anni.Close()
+        End If
         If objConnection.State = ConnectionState.Open Then
             objConnection.Close()
         End If
-errGestione:
         If Err.Number <> 0 Then
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim errf As String
