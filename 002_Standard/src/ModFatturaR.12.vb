@@ -218,14 +218,15 @@ Errore:
 
     Private Sub ComboBox2_SelectedIndexChanged_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox2.SelectedIndexChanged
         On Error Resume Next
-        ' Under Resume Next, text that does not convert leaves bb, and BBB below, at 0, and
-        ' execution continues.
-        Dim bb As Double = TextBox14.Text
-        Dim BBB As Double = TextBox12.Text
+        ' Text that does not convert in the quantity or either amount field keeps the button disabled.
+        Dim bb As Double
+        Dim BBB As Double
+        Dim QTA As Double
+        Dim Convertiti As Boolean = Double.TryParse(TextBox14.Text, bb) And Double.TryParse(TextBox12.Text, BBB) And Double.TryParse(TextBox10.Text, QTA)
         ' The button is enabled only when all six fields are filled and TextBox14 does not exceed
-        ' TextBox12, unless TextBox12 is negative. For example, 40 against 50 enables it and 60
-        ' against 50 disables it.
-        If (TextBox10.Text <> "") And (TextBox11.Text <> "") And (TextBox12.Text <> "") And (TextBox14.Text <> "") And ComboBox2.Text <> "" And ComboBox3.Text <> "" And (bb <= BBB Or BBB < 0) Then
+        ' TextBox12 times TextBox10, unless TextBox12 is negative. For example, 60 against 50 × 2
+        ' enables it and 110 against 50 × 2 disables it.
+        If Convertiti And (TextBox10.Text <> "") And (TextBox11.Text <> "") And (TextBox12.Text <> "") And (TextBox14.Text <> "") And ComboBox2.Text <> "" And ComboBox3.Text <> "" And (bb <= BBB * QTA Or BBB < 0) Then
             Button5.Enabled = True
         Else
             Button5.Enabled = False
