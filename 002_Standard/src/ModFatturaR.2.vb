@@ -183,6 +183,10 @@ errore:
 
         Exit Sub
 errore:
+        If lettorex IsNot Nothing AndAlso Not lettorex.IsClosed Then lettorex.Close()
+        If lettorez IsNot Nothing AndAlso Not lettorez.IsClosed Then lettorez.Close()
+        If lettorey IsNot Nothing AndAlso Not lettorey.IsClosed Then lettorey.Close()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
         MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & _
         "Contattare il Fornitore del Software per segnalare l'errore.")
         File.AppendAllText(Application.StartupPath + "\Error.log", Date.Now.Day.ToString & "/" & Date.Now.Month.ToString _
