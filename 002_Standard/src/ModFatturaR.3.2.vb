@@ -16,6 +16,7 @@ Partial Public Class ModFatturaR
     End Sub
 
     Private Sub TextBox1_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox1.TextChanged
+        If Not IsNumeric(ComboBox9.Text) Or Not IsNumeric(TextBox1.Text) Then Exit Sub
         If (CDbl(ComboBox9.Text) = 11 Or CDbl(ComboBox9.Text) = 9 Or CDbl(ComboBox9.Text) = 4 Or CDbl(ComboBox9.Text) = 6) And TextBox1.Text <> "" Then
             ' These are the four 30-day months, and an empty day text is left as it is.
             If CDbl(TextBox1.Text) > 30 Then TextBox1.Text = "30" 'these months have 30 days
