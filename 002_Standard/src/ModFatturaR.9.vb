@@ -11,7 +11,7 @@ Partial Public Class ModFatturaR
 
     Friend WithEvents ComboBox5 As System.Windows.Forms.ComboBox
 
-    Private Sub modificariga()
+    Private Function modificariga() As Boolean
         On Error GoTo Err_
 
         Dim indivat As Integer = 0
@@ -40,9 +40,10 @@ Partial Public Class ModFatturaR
             contatore = FIVA4
         End If
 
-        ' The deduction is converted before any total or cell is changed, so non-numeric text
-        ' jumps to Err_ with the row and totals left as they were.
+        ' The deduction and the quantity are converted before any total or cell is changed, so
+        ' non-numeric text jumps to Err_ with the row and totals left as they were.
         Dim ritenutariga As Double : ritenutariga = 1 * TextBox14.Text
+        Dim qtariga As Double : qtariga = 1 * TextBox10.Text
 
         ' These subtractions must run before the row is overwritten below, because they take the
         ' old taxable amount, discount and line total out of the totals. An error after this point
@@ -127,15 +128,16 @@ Partial Public Class ModFatturaR
             DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(8).Value = Math.Round(Math.Round(NumeroNuovoPrezzoIvato + DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(9).Value * (DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(6).Value / 100) - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value, 2, MidpointRounding.AwayFromZero) * DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(1).Value, 2, MidpointRounding.AwayFromZero)
 
         End If
+        modificariga = True
 
 Err_:
         ' The normal path also reaches this label, so only a nonzero error number shows the
-        ' message and writes to Error.log.
+        ' message and writes to Error.log. After an error the result stays False.
         If Err.Number <> 0 Then
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             File.AppendAllText(Application.StartupPath & "\Error.log", Now.Day.ToString & "/" & Now.Month.ToString & "/" & Now.Year.ToString & " Ora:" & Now.Hour & ":" & Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
         End If
-    End Sub
+    End Function
 
     Private Sub ComboBox6_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox6.SelectedIndexChanged
         ' The connection is opened only when closed, and it is closed again at the end.
@@ -153,12 +155,15 @@ Err_:
         cmdEstrai = New OleDbCommand(CStr(strEstrazione), objConnection)
         cmdEstrai.Parameters.AddWithValue("@ARTIVA", conto)
         datiEstrazione = cmdEstrai.ExecuteReader()
-        datiEstrazione.Read()
-        TextBox13.Text = datiEstrazione(0).ToString
+        Try
+            datiEstrazione.Read()
+            TextBox13.Text = datiEstrazione(0).ToString
 
-        datiEstrazione.Close()
-        If objConnection.State = ConnectionState.Open Then
-            objConnection.Close()
-        End If
+        Finally
+            datiEstrazione.Close()
+            If objConnection.State = ConnectionState.Open Then
+                objConnection.Close()
+            End If
+        End Try
     End Sub
 End Class
