@@ -183,6 +183,9 @@ ErHand:
             ' Appends one line per error to Error.log in the program folder, creating the file if
             ' it is absent.
             System.IO.File.AppendAllText(Application.StartupPath & "\Error.log", System.DateTime.Now.Day.ToString & "/" & System.DateTime.Now.Month.ToString & "/" & System.DateTime.Now.Year.ToString & " Ora:" & System.DateTime.Now.Hour & ":" & System.DateTime.Now.Minute & " - Error Number: " & CType(Err.Number, String) & " Line:" & CType(Err.Erl, String) & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
+            If objConnection.State = ConnectionState.Open Then
+                objConnection.Close()
+            End If
         Else
         End If
     End Sub
@@ -314,7 +317,8 @@ ErHand:
     Private Sub TextBox1_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox1.TextChanged
 
         ' And does not short-circuit, so ComboBox9 is converted even when TextBox1 is empty.
-        ' ComboBox9 must hold a number whenever TextBox1 changes.
+        ' Until a month is picked and a day typed there is nothing to cap.
+        If Not IsNumeric(ComboBox9.Text) Or Not IsNumeric(TextBox1.Text) Then Exit Sub
         If (CType(ComboBox9.Text, Double) = 11 Or CType(ComboBox9.Text, Double) = 9 Or CType(ComboBox9.Text, Double) = 4 Or CType(ComboBox9.Text, Double) = 6) And TextBox1.Text <> "" Then
             If CType(TextBox1.Text, Double) > 30 Then
                 ' Writing TextBox1.Text raises TextChanged again. The second pass finds the value
@@ -341,7 +345,7 @@ ErHand:
         Else
             Button6.Enabled = False
         End If
-        modificariga()
+        If Not modificariga() Then Exit Sub
         aggiornatotaliMOD()
         ' This runs last, so it pads the totals just written by aggiornatotaliMOD.
         sistemadecimaliMOD()
@@ -386,11 +390,11 @@ ErHand:
                 aliquota2 = 3
                 aliquota = FIVA4
         End Select
-        DataGridView2.Rows(aliquota2).Cells(0).Value = (DataGridView2.Rows(aliquota2).Cells(0).Value + DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value) * 1
+        DataGridView2.Rows(aliquota2).Cells(0).Value = DataGridView2.Rows(aliquota2).Cells(0).Value + DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value * 1
         ' Multiplying by 1 makes the grid value numeric before the late-bound +, so the cell gets
         ' a sum. Two string operands would be joined instead.
         DataGridView2.Rows(aliquota2).Cells(2).Value = DataGridView2.Rows(aliquota2).Cells(2).Value + DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value * 1
-        DataGridView2.Rows(aliquota2).Cells(3).Value = (DataGridView2.Rows(aliquota2).Cells(3).Value + DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(8).Value) * 1
+        DataGridView2.Rows(aliquota2).Cells(3).Value = DataGridView2.Rows(aliquota2).Cells(3).Value + DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(8).Value * 1
         DataGridView3.Rows(0).Cells(0).Value = DataGridView3.Rows(0).Cells(0).Value + DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value * 1
         DataGridView3.Rows(0).Cells(1).Value = DataGridView3.Rows(0).Cells(1).Value + DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(8).Value * 1
         Exit Sub
