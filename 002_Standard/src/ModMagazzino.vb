@@ -189,6 +189,7 @@ gestioneerrore:
     End Sub
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+        If ComboBox1.SelectedIndex < 0 Then Exit Sub
         If MsgBox("Salvare le modifiche del magazzino " & ComboBox1.Text & "?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
             modifica()
             ' Reloading rebuilds MAGAZZINO, so the indexes follow the new name order after a
