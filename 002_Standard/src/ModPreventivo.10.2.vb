@@ -243,11 +243,11 @@ Err_:
             ivavalore2 = FIVA4
         End If
 
-        Me.DataGridView2.Rows(riga3).Cells(0).Value = (Me.DataGridView2.Rows(riga3).Cells(0).Value + Me.DataGridView1.Rows(Me.DataGridView1.CurrentRow.Index).Cells(5).Value) * 1
+        Me.DataGridView2.Rows(riga3).Cells(0).Value = Me.DataGridView2.Rows(riga3).Cells(0).Value + (Me.DataGridView1.Rows(Me.DataGridView1.CurrentRow.Index).Cells(5).Value * 1)
 
 
         Me.DataGridView2.Rows(riga3).Cells(2).Value = Me.DataGridView2.Rows(riga3).Cells(2).Value + (Me.DataGridView1.Rows(Me.DataGridView1.CurrentRow.Index).Cells(7).Value * 1)
-        Me.DataGridView2.Rows(riga3).Cells(3).Value = (Me.DataGridView2.Rows(riga3).Cells(3).Value + (Me.DataGridView1.Rows(Me.DataGridView1.CurrentRow.Index).Cells(8).Value)) * 1
+        Me.DataGridView2.Rows(riga3).Cells(3).Value = Me.DataGridView2.Rows(riga3).Cells(3).Value + (Me.DataGridView1.Rows(Me.DataGridView1.CurrentRow.Index).Cells(8).Value * 1)
 
         Me.DataGridView3.Rows(0).Cells(0).Value = Me.DataGridView3.Rows(0).Cells(0).Value + (Me.DataGridView1.Rows(Me.DataGridView1.CurrentRow.Index).Cells(7).Value * 1)
         Me.DataGridView3.Rows(0).Cells(1).Value = Me.DataGridView3.Rows(0).Cells(1).Value + (Me.DataGridView1.Rows(Me.DataGridView1.CurrentRow.Index).Cells(8).Value * 1)
