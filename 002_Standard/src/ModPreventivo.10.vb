@@ -58,7 +58,7 @@ Partial Public Class ModPreventivo
                         Iva7 = Math.Round((Fivato7 * FA) / 100, 2, MidpointRounding.AwayFromZero) 'calcolo Iva 
                         ' Example: cell 4 = 100, cell 7 = 20, cell 1 = 2, FA = 22 gives 20/2 = 10,
                         ' (100-10)*22/100 = 19,8, (100+19,8)*2 = 239,6, minus 20 = 219,6.
-                        PUA = Math.Round((((SA + (SA - (SBA / SPUA)) * FA / 100) * SPUA) - SBA), 2, MidpointRounding.AwayFromZero) 'calcolo Iva
+                        PUA = Math.Round(If(SPUA = 0, (SA * SPUA + (SA * SPUA - SBA) * FA / 100) - SBA, (((SA + (SA - (SBA / SPUA)) * FA / 100) * SPUA) - SBA)), 2, MidpointRounding.AwayFromZero) 'calcolo Iva
                         DataGridView1.Rows(rr).Cells(8).Value = PUA 'calcolo Iva
                     Else
                         ' The rounding is applied before multiplying by cell 1, so the product is
@@ -279,9 +279,9 @@ Errore:
         End If
         ' If ComboBox3 matches none of the four rates, decidere stays 0 and the amounts go to the
         ' FIVA1 row.
-        DataGridView2.Rows(decidere).Cells(0).Value = (DataGridView2.Rows(decidere).Cells(0).Value + DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value) * 1
+        DataGridView2.Rows(decidere).Cells(0).Value = DataGridView2.Rows(decidere).Cells(0).Value + (DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value * 1)
         DataGridView2.Rows(decidere).Cells(2).Value = DataGridView2.Rows(decidere).Cells(2).Value + (DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value * 1)
-        DataGridView2.Rows(decidere).Cells(3).Value = (DataGridView2.Rows(decidere).Cells(3).Value + DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(8).Value) * 1
+        DataGridView2.Rows(decidere).Cells(3).Value = DataGridView2.Rows(decidere).Cells(3).Value + (DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(8).Value * 1)
         DataGridView3.Rows(0).Cells(0).Value = (DataGridView3.Rows(0).Cells(0).Value + (DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value * 1))
         DataGridView3.Rows(0).Cells(1).Value = (DataGridView3.Rows(0).Cells(1).Value + (DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(8).Value * 1))
 Errore:
