@@ -277,6 +277,9 @@ erroref:
         End If
         Exit Sub
 erroreUsed:
+        If dataread IsNot Nothing AndAlso Not dataread.IsClosed Then dataread.Close()
+        If objDataReader IsNot Nothing AndAlso Not objDataReader.IsClosed Then objDataReader.Close()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
         GoTo erroref
     End Sub
 
@@ -302,6 +305,7 @@ erroreUsed:
             PrintPreviewDialog1.Document.PrinterSettings.PrinterName = Principale.TextBox8.Text
         End If
         PrintPreviewDialog1.ShowDialog()
+        PrintPreviewDialog1.Dispose()
     End Sub
 
     Private Sub ComboBox3_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles ComboBox3.KeyPress
