@@ -130,6 +130,10 @@ ErrHandler:
 
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbNewLine & "Contattare il Fornitore del Software per segnalare l'errore.")
             File.AppendAllText(Application.StartupPath & "\Error.log", Date.Now.Day.ToString + "/" + Date.Now.Month.ToString + "/" + Date.Now.Year.ToString + " Ora:" + CStr(Date.Now.Hour) + ":" + CStr(Date.Now.Minute) + " - Error Number: " + CStr(Err.Number) + " Line:" + CStr(Erl()) + " in Form " + Me.Name.ToString + " - Descrizione Tecnica: " & Err.Description + vbNewLine)
+            If dr IsNot Nothing AndAlso Not dr.IsClosed Then dr.Close()
+            If dr2 IsNot Nothing AndAlso Not dr2.IsClosed Then dr2.Close()
+            If dr3 IsNot Nothing AndAlso Not dr3.IsClosed Then dr3.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             Exit Sub
         Else
         End If
@@ -148,6 +152,7 @@ ErrHandler:
             NumPagine = CInt(Int(1 + (DataGridView1.Rows.Count / 20 - 0.01)))
         End If
 
+        If PrintPreviewDialog1 IsNot Nothing Then PrintPreviewDialog1.Dispose()
         PrintPreviewDialog1 = New PrintPreviewDialog
         PrintPreviewDialog1.Document = PrintDocument1
         ' An empty name leaves the document's current printer unchanged.
