@@ -61,6 +61,7 @@ Partial Public Class ModPreventivo
 ' Any error shows a message and appends a line (day/month/year, hour:minute, error number and
 ' description) to Error.log in the program's folder. The list stays as filled so far.
 err_handler:
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
         If Err.Number Then
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbNewLine & "Contattare il Fornitore del Software per segnalare l'errore.")
             IO.File.AppendAllText(Application.StartupPath & "\Error.log", DateTime.Now.Day.ToString() & "/" & DateTime.Now.Month.ToString() & "/" & DateTime.Now.Year.ToString() & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbNewLine)
@@ -409,11 +410,11 @@ err_handler:
             aliquota = FIVA4
         End If
 
-        DataGridView2.Rows(riga).Cells(0).Value = (DataGridView2.Rows(riga).Cells(0).Value + DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(5).Value) * 1
+        DataGridView2.Rows(riga).Cells(0).Value = DataGridView2.Rows(riga).Cells(0).Value * 1 + DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(5).Value * 1
         ' Multiplying the cell by 1 makes it a number, so + adds the values instead of joining the
         ' texts.
         DataGridView2.Rows(riga).Cells(2).Value = DataGridView2.Rows(riga).Cells(2).Value + DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value * 1
-        DataGridView2.Rows(riga).Cells(3).Value = (DataGridView2.Rows(riga).Cells(3).Value + DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(8).Value) * 1
+        DataGridView2.Rows(riga).Cells(3).Value = DataGridView2.Rows(riga).Cells(3).Value * 1 + DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(8).Value * 1
 
         ' Cells 7 and 8 of the line also go into the overall totals, so DataGridView3 should equal
         ' the sum of columns 2 and 3 of DataGridView2.
