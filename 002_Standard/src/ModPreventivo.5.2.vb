@@ -33,6 +33,8 @@ gestore:
         MsgBox("Preventivo modificato")
     End Sub
     Private Sub emettifattura()
+        On Error GoTo gestore
+
         Dim str_sql As String
         Dim GiornoOggi As Integer, Mese As Integer, Anno As Integer
         Dim Cod As Integer
@@ -306,6 +308,7 @@ gestore:
 
 gestore:
         If Err.Number <> 0 Then
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString() & " in Form " & Name.ToString() & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim NomeFile As String = Application.StartupPath & "\Error.log"
             File.AppendAllText(NomeFile, (Date.Now.Day.ToString() & "/" & Date.Now.Month.ToString() & "/" & Date.Now.Year.ToString() & " Ora:" & CStr(Date.Now.Hour) & ":" & CStr(Date.Now.Minute) & " - Error Number: " & CStr(Err.Number) & " Line:" & CStr(Err.Erl) & " in Form " & Name.ToString() & " - Descrizione Tecnica: " & Err.Description & vbCrLf))
@@ -321,8 +324,8 @@ gestore:
     End Sub
 
     Private Sub TextBox15_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBox15.MouseClick
-        If TextBox12.Text = "0,00" Then
-            TextBox12.Text = ""
+        If TextBox15.Text = "0,00" Then
+            TextBox15.Text = ""
 
         End If
     End Sub
@@ -334,8 +337,8 @@ gestore:
     End Sub
 
     Private Sub TextBox16_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBox16.MouseClick
-        If TextBox12.Text = "0,00" Then
-            TextBox12.Text = ""
+        If TextBox16.Text = "0,00" Then
+            TextBox16.Text = ""
 
         End If
     End Sub
@@ -347,8 +350,8 @@ gestore:
     End Sub
 
     Private Sub TextBox17_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBox17.MouseClick
-        If TextBox12.Text = "0,00" Then
-            TextBox12.Text = ""
+        If TextBox17.Text = "0,00" Then
+            TextBox17.Text = ""
 
         End If
     End Sub
