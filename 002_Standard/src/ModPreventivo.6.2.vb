@@ -253,6 +253,7 @@ Err_Handler:
 
         ' A missing IvaPreventivi row makes Read return False, and reading DT(0) then throws. That
         ' error, like any failed query or read, lands in the Catch.
+        Dim DT As OleDbDataReader = Nothing
         Try
 
             Dim stringaSQLIva As Object
@@ -262,7 +263,6 @@ Err_Handler:
 
             objCommand = New OleDbCommand(stringaSQLIva, objConnection)
 
-            Dim DT As OleDbDataReader
             DT = objCommand.ExecuteReader
 
             DT.Read()
@@ -276,6 +276,7 @@ Err_Handler:
             DT.Close()
 
         Catch ex As Exception
+            If DT IsNot Nothing AndAlso Not DT.IsClosed Then DT.Close()
             ' The fallback uses whatever FIVA1..FIVA4 hold at this moment.
             DataGridView2.Rows(0).Cells(1).Value = FIVA1 & "%"
             DataGridView2.Rows(1).Cells(1).Value = FIVA2 & "%"
