@@ -116,11 +116,11 @@ Partial Public Class ModPreventivo
             PROVINCIA = PROVINCIA.Replace("'", "''")
             com = com.Replace("'", "''")
             dr12.Close()
-        End If
 
-        istruzioneSql = "UPDATE IntestazionePreventivi SET Nome='" & NOME & "',Via='" & via & "',N='" & CIVICO & "',CAP='" & CAP & "',Citta='" & citta & "',Stato='" & stato & "',Piva='" & pIva & "',CF='" & CF & "',Reg='" & PROVINCIA & "',Logo='" & com & "' WHERE Fattura=" & contafatture & ""
-        Dim cmd5 As OleDbCommand = New OleDbCommand(istruzioneSql, objConnection)
-        Dim da5 As OleDbDataAdapter = cmd5.ExecuteScalar()
+            istruzioneSql = "UPDATE IntestazionePreventivi SET Nome='" & NOME & "',Via='" & via & "',N='" & CIVICO & "',CAP='" & CAP & "',Citta='" & citta & "',Stato='" & stato & "',Piva='" & pIva & "',CF='" & CF & "',Reg='" & PROVINCIA & "',Logo='" & com & "' WHERE Fattura=" & contafatture & ""
+            Dim cmd5 As OleDbCommand = New OleDbCommand(istruzioneSql, objConnection)
+            Dim da5 As OleDbDataAdapter = cmd5.ExecuteScalar()
+        End If
 
 
         'AGGIORNO DESTINATARI-----------------------------------------
