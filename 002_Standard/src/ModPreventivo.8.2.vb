@@ -212,6 +212,9 @@ Partial Public Class ModPreventivo
 
         Exit Sub
 errorProcedure:
+        If leggo3 IsNot Nothing AndAlso Not leggo3.IsClosed Then leggo3.Close()
+        If leggo IsNot Nothing AndAlso Not leggo.IsClosed Then leggo.Close()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
         If Err.Number <> 0 Then
             MsgBox("Unexpected error" & Err.Number.ToString + " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             ' Error.log is appended to in the startup folder, so the file grows with every error.
@@ -305,15 +308,15 @@ errorProcedure:
     Private Sub TextBox1_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox1.TextChanged
 
         'controlla numero giorni (max 30 e max 29 su febbraio
-        If (ComboBox9.Text = 11 Or ComboBox9.Text = 9 Or ComboBox9.Text = 4 Or ComboBox9.Text = 6) And Not TextBox1.Text = "" Then
-            ' The comparison converts the text to a number, so a non-numeric day raises an error
-            ' here. Setting Text runs this handler again, and the second pass finds the day in
+        If (Val(ComboBox9.Text) = 11 Or Val(ComboBox9.Text) = 9 Or Val(ComboBox9.Text) = 4 Or Val(ComboBox9.Text) = 6) And IsNumeric(TextBox1.Text) Then
+            ' The comparison converts the text to a number; only a numeric day reaches it.
+            ' Setting Text runs this handler again, and the second pass finds the day in
             ' range and changes nothing.
             If TextBox1.Text > 30 Then
                 TextBox1.Text = "30"
             End If
-        ElseIf Not TextBox1.Text = "" Then
-            If ComboBox9.Text = 2 Then
+        ElseIf IsNumeric(TextBox1.Text) Then
+            If Val(ComboBox9.Text) = 2 Then
                 If Int(TextBox1.Text) > 29 Then
                     TextBox1.Text = "29"
                 End If
