@@ -60,9 +60,9 @@ Partial Public Class ModPreventivo
                         ' With a discount, the discount is spread over the quantity before VAT is
                         ' applied, so VAT is charged on the discounted price. For example, price
                         ' 100, discount 10, quantity 2 and rate 22 give (100 + 95 × 0.22) × 2 − 10
-                        ' = 231.8. A zero quantity makes sc / qta infinite and the result NaN, and
-                        ' no error is raised.
-                        Dim Tot_i As Object = Math.Round(((prz + ((prz - (sc / qta)) * iva2 / 100)) * qta) - sc, 2, MidpointRounding.AwayFromZero)
+                        ' = 231.8. A zero quantity gives the same expression with the quantity
+                        ' multiplied through, that is minus the discount with its VAT.
+                        Dim Tot_i As Object = Math.Round(If(qta = 0, ((prz * qta) + (((prz * qta) - sc) * iva2 / 100)) - sc, ((prz + ((prz - (sc / qta)) * iva2 / 100)) * qta) - sc), 2, MidpointRounding.AwayFromZero)
                         DataGridView1.Rows(i).Cells(8).Value = Tot_i
 
                     Else
