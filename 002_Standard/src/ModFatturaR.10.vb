@@ -504,7 +504,7 @@ Partial Public Class ModFatturaR
 
             NumPagParziale = NumPagParziale + 1
         End If
-        ' The connection is closed only when the page completes without error.
+        ' On normal completion the connection is closed here. After an error it is closed at Salva.
         If objConnection.State = ConnectionState.Open Then
             objConnection.Close()
         End If
@@ -512,6 +512,9 @@ Partial Public Class ModFatturaR
 Salva:
 
         If Err.Number <> 0 Then
+            If rea IsNot Nothing AndAlso Not rea.IsClosed Then rea.Close()
+            If rs IsNot Nothing AndAlso Not rs.IsClosed Then rs.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             ' This appends to Error.log in the startup folder and creates the file if it is
             ' absent.
