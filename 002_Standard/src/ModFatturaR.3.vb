@@ -599,6 +599,9 @@ Partial Public Class ModFatturaR
 ' logged.
 Err_:
         If Err.Number <> 0 Then
+            If objReader2 IsNot Nothing AndAlso Not objReader2.IsClosed Then objReader2.Close()
+            If objReader IsNot Nothing AndAlso Not objReader.IsClosed Then objReader.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             ' Shows the error number and form name, then appends a line with the date, time,
             ' number, Erl and description to Error.log in the startup folder.
             MsgBox("Unexpected error" & Err.Number.ToString & _
