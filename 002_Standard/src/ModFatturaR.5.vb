@@ -173,14 +173,15 @@ errore:
     Private Sub DataGridView1_CellClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView1.CellClick
         If DataGridView1.RowCount = 0 Then Exit Sub
 
-        ' There is no error trap here, so an empty cell makes Value.ToString throw.
+        ' There is no error trap here. The discount cell, the last one an insertion fills, may be
+        ' empty after a failed one, so it is read with Convert.ToString.
         ComboBox2.SelectedItem = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(0).Value.ToString
         TextBox10.Text = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(1).Value.ToString
         ComboBox5.SelectedItem = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(2).Value.ToString
         TextBox11.Text = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(3).Value.ToString
         TextBox12.Text = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(9).Value.ToString
         ComboBox3.Text = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(6).Value.ToString
-        TextBox14.Text = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value.ToString
+        TextBox14.Text = Convert.ToString(DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value)
 
         Button2.Visible = True
 
@@ -268,8 +269,8 @@ errore:
 
     ''' <summary>
     ''' The first row with VAT "0" sets ARTIVA to 1 and shows the related fields, then stops.
-    ''' Otherwise the last row leaves ARTIVA at 0. On an empty grid the loop does nothing and the
-    ''' previous state stays.
+    ''' Otherwise, and also on an empty grid, ARTIVA is set to 0 and the related fields are
+    ''' hidden.
     ''' </summary>
     Private Sub controlloartiva()
 
@@ -292,6 +293,13 @@ errore:
                 Label18.Visible = False
             End If
         Next
+
+        ARTIVA = 0
+        ComboBox6.Enabled = True
+        ComboBox6.Visible = False
+        TextBox13.Visible = False
+        Label17.Visible = False
+        Label18.Visible = False
 
     End Sub
 
@@ -384,6 +392,8 @@ errore:
 errore:
 
         If Err.Number <> 0 Then
+            If rsQuery IsNot Nothing AndAlso Not rsQuery.IsClosed Then rsQuery.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Str$(Err.Number) & " in Form " & Me.Name.ToString() & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             System.IO.File.AppendAllText(System.Windows.Forms.Application.StartupPath + "\Error.log", System.DateTime.Now.Day.ToString() + "/" _
                                + System.DateTime.Now.Month.ToString() + "/" _
