@@ -293,10 +293,10 @@ Partial Public Class ModFatturaR
             F8 = "INSERT INTO ContenutoFatturaR (Fattura,Descrizione,Un,Quantità,PrezzoUni,AliquotaIVA,Sconto,CODICE,Prez3) VALUES (?,?,?,?,?,?,?,?,?)"
             CMD8 = New OleDbCommand(F8, objConnection)
             CMD8.Parameters.AddWithValue("?", IDF)
-            CMD8.Parameters.AddWithValue("?", DESCRIZIONE)
-            CMD8.Parameters.AddWithValue("?", STR)
             ' Empty grid cells come back as Nothing. These are replaced by "" so every placeholder
             ' receives a value.
+            CMD8.Parameters.AddWithValue("?", If(DESCRIZIONE, ""))
+            CMD8.Parameters.AddWithValue("?", If(STR, ""))
             CMD8.Parameters.AddWithValue("?", If(UNITAMISURA, ""))
             CMD8.Parameters.AddWithValue("?", If(QUANTITA, ""))
             ' CStr also follows the current culture, so 0.22 is stored as the text "0,22" under an
@@ -411,8 +411,7 @@ errore:
     End Sub
 
     Private Sub riempimesi()
-        ' Any error jumps to errore, which skips the close at the end, so the connection can stay
-        ' open after a failure.
+        ' Any error jumps to errore, which closes the reader and the connection before logging.
         On Error GoTo errore
         Dim Contat5 As Integer
         Dim objRequestommand As OleDbCommand = New OleDbCommand()
@@ -463,6 +462,8 @@ errore:
 
         Exit Sub
 errore:
+        If Rsqr IsNot Nothing AndAlso Not Rsqr.IsClosed Then Rsqr.Close()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
         If Err.Number Then
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.", MsgBoxStyle.OkOnly)
             Dim logFile As String = Application.StartupPath & "\Error.log"
