@@ -145,10 +145,10 @@ Errore:
             objConnection.Open()
         End If
 
+        Dim myreaderIVA As OleDbDataReader = Nothing
         Try
             Dim Tabella As String
             Dim myCommandIVA As OleDbCommand
-            Dim myreaderIVA As OleDbDataReader
 
             Tabella = "SELECT iva1,iva2,iva3,iva4 FROM IvaFattureR WHERE IDfattura=" & IDF & ""
             myCommandIVA = New OleDbCommand(Tabella, objConnection)
@@ -163,6 +163,7 @@ Errore:
             myreaderIVA.Close()
 
         Catch ex As Exception
+            If myreaderIVA IsNot Nothing Then myreaderIVA.Close()
             DataGridView2.Rows(0).Cells(1).Value = FIVA1 & "%"
             DataGridView2.Rows(1).Cells(1).Value = FIVA2 & "%"
             DataGridView2.Rows(2).Cells(1).Value = FIVA3 & "%"
@@ -316,6 +317,10 @@ Errore:
         End If
 Errore:
         If Err.Number <> 0 Then
+            If myreaderRIPETIZIONE IsNot Nothing Then myreaderRIPETIZIONE.Close()
+            If myreaderCliente IsNot Nothing Then myreaderCliente.Close()
+            If myreaderCliente2 IsNot Nothing Then myreaderCliente2.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
 
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf _
             & "Contattare il Fornitore del Software per segnalare l'errore.")
