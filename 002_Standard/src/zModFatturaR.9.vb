@@ -11,7 +11,7 @@ Partial Public Class zModFatturaR
 
     Friend WithEvents ComboBox5 As System.Windows.Forms.ComboBox
 
-    Private Sub modificariga() 'sostituibile
+    Private Function modificariga() As Boolean 'sostituibile
         On Error GoTo ErrorHandler
 
         Dim IMPTOTQTA4, IMPTOTQTA As Double : IMPTOTQTA4 = 0 : IMPTOTQTA = 0
@@ -42,9 +42,10 @@ Partial Public Class zModFatturaR
             VALIVA = FIVA4
         End If
 
-        ' The deduction is converted before any total or cell is changed, so non-numeric text
-        ' jumps to ErrorHandler with the row and totals left as they were.
+        ' The deduction and the quantity are converted before any total or cell is changed, so
+        ' non-numeric text jumps to ErrorHandler with the row and totals left as they were.
         Dim ritenutariga As Double : ritenutariga = 1 * TextBox14.Text
+        Dim qtariga As Double : qtariga = 1 * TextBox10.Text
 
         DataGridView2.Rows(COTRI).Cells(0).Value = Math.Round(DataGridView2.Rows(COTRI).Cells(0).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value, 2, MidpointRounding.AwayFromZero)
         DataGridView2.Rows(COTRI).Cells(2).Value = Math.Round(DataGridView2.Rows(COTRI).Cells(2).Value - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value, 2, MidpointRounding.AwayFromZero)
@@ -109,8 +110,9 @@ Partial Public Class zModFatturaR
             ' Price 10, VAT 22, qty 3, no deduction gives (10 + 2,2) * 3 = 36,60.
             DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(8).Value = Math.Round(Math.Round((prezzoriga + (DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(9).Value * (DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(6).Value / 100))) - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value, 2, MidpointRounding.AwayFromZero) * DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(1).Value, 2, MidpointRounding.AwayFromZero)
         End If
+        modificariga = True
 ' Normal flow also falls through to this label. Err.Number is then 0, so nothing is shown or
-' logged.
+' logged. After an error the result stays False.
 ErrorHandler:  ' Error-handling routine.
         If Err.Number <> 0 Then
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
@@ -118,7 +120,7 @@ ErrorHandler:  ' Error-handling routine.
             File.AppendAllText(fileathMe, DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
         Else
         End If
-    End Sub
+    End Function
 
     Private Sub ComboBox6_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox6.SelectedIndexChanged
 
