@@ -231,7 +231,9 @@ Errore_sql:
     Private Sub TextBox1_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox1.TextChanged
         ' Caps the day in TextBox1 by the month in ComboBox9. April, June, September and November
         ' allow 30, February allows 29 and the other months allow 31. Setting the text fires this
-        ' handler again, but the value is then within range, so it stops there.
+        ' handler again, but the value is then within range, so it stops there. Until a month is
+        ' picked and a day typed there is nothing to cap.
+        If Not IsNumeric(ComboBox9.Text) Or Not IsNumeric(TextBox1.Text) Then Exit Sub
         If (CDbl(ComboBox9.Text) = 11 Or CDbl(ComboBox9.Text) = 9 Or CDbl(ComboBox9.Text) = 4 Or CDbl(ComboBox9.Text) = 6) And TextBox1.Text <> "" Then
             If CDbl(TextBox1.Text) > 30 Then
                 TextBox1.Text = "30"
@@ -259,7 +261,8 @@ Errore_sql:
         End If
         ' The totals are updated before sistemadecimaliMOD runs, so the padding also covers the
         ' VAT rows and grand totals that were just changed.
-        modificariga() : aggiornatotaliMOD() : sistemadecimaliMOD()
+        If Not modificariga() Then Exit Sub
+        aggiornatotaliMOD() : sistemadecimaliMOD()
         Button2.Visible = False
         ' From here on, a text box that does not convert to a number does not stop the handler.
         On Error Resume Next
