@@ -224,16 +224,16 @@ errHand:
         e.Handled = True
     End Sub
     Private Sub ComboBox2_SelectedIndexChanged_1(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboBox2.SelectedIndexChanged
-        ' If CDbl fails on non-numeric text, the variable stays at 0 and the check still runs.
+        ' Text that does not convert in the quantity or either amount field keeps the button disabled.
         On Error Resume Next
         Dim dip1 As Double
         Dim dip2 As Double
-        dip1 = CDbl(TextBox14.Text)
-        dip2 = CDbl(TextBox12.Text)
+        Dim dip3 As Double
+        Dim Convertiti As Boolean = Double.TryParse(TextBox14.Text, dip1) And Double.TryParse(TextBox12.Text, dip2) And Double.TryParse(TextBox10.Text, dip3)
         ' The button is enabled only when all six fields are filled and the TextBox14 value is not
-        ' greater than the TextBox12 value, or when TextBox12 is negative. For example, 50 against
-        ' 40 disables it, while 30 against 40 enables it.
-        If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And (Not (dip1 > dip2) Or dip2 < 0) Then
+        ' greater than the TextBox12 value times the TextBox10 quantity, or when TextBox12 is
+        ' negative. For example, 90 against 40 × 2 disables it, while 70 against 40 × 2 enables it.
+        If Convertiti And TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And (Not (dip1 > dip2 * dip3) Or dip2 < 0) Then
             Button5.Enabled = True
         Else
             Button5.Enabled = False
