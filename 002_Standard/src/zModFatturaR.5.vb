@@ -171,7 +171,8 @@ errgah:
             ' The edit field takes the three-decimal price from cell 9, not the rounded cell 4.
             TextBox12.Text = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(9).Value.ToString
             ComboBox3.Text = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(6).Value.ToString
-            TextBox14.Text = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value.ToString
+            ' The discount cell, the last one an insertion fills, may be empty after a failed one.
+            TextBox14.Text = Convert.ToString(DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value)
             ' Button2 stays visible only while a row is picked; deletion and clearing hide it
             ' again.
             Button2.Visible = True
@@ -254,8 +255,8 @@ errgah:
     Private Sub controlloartiva()
         Dim conta As Integer = 0
         ' ARTIVA ends at 1 if any row has rate "0", since Exit Sub stops later rows from resetting
-        ' it. With no rows the loop does not run, and ARTIVA and the controls keep their previous
-        ' state.
+        ' it. Otherwise, and also with no rows, ARTIVA is set to 0 and the related fields are
+        ' hidden.
         For conta = 0 To DataGridView1.RowCount - 1
             If DataGridView1.Rows(conta).Cells(6).Value = "0" Then
                 ARTIVA = 1
@@ -274,6 +275,13 @@ errgah:
                 Label18.Visible = False
             End If
         Next
+
+        ARTIVA = 0
+        ComboBox6.Enabled = True
+        ComboBox6.Visible = False
+        TextBox13.Visible = False
+        Label17.Visible = False
+        Label18.Visible = False
 
     End Sub
 
