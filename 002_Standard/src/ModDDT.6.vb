@@ -49,6 +49,7 @@ Partial Public Class ModDDT
         Logo = ""
         Provincia = ""
         Dim riga As Integer
+        On Error GoTo GestioneErrore
         objusc11 = New OleDbCommand
 
         ' The connection may already be open from earlier work on the form, so it is opened only
@@ -294,9 +295,9 @@ Partial Public Class ModDDT
             ALIQUOTA = DataGridView1.Rows(riga).Cells(7).Value
             COD2 = DataGridView1.Rows(riga).Cells(2).Value
 
-            ' ALI is declared outside the loop. A value other than "4", "10", "20" or "Esente"
-            ' keeps the rate from the previous row, and 0 on the first row. For example, "10"
-            ' gives 0.1.
+            ' ALI is declared outside the loop and reset for each row. A value other than "4",
+            ' "10", "20" or "Esente" gives 0. For example, "10" gives 0.1.
+            ALI = 0.0
             If Prez = "4" Then
                 ALI = 0.04
             End If
@@ -400,7 +401,9 @@ Partial Public Class ModDDT
             objConnection.Close()
         End If
 
-        objReader7.Close()
+GestioneErrore:
+        If objReader8 IsNot Nothing AndAlso Not objReader8.IsClosed Then objReader8.Close()
+        If objReader7 IsNot Nothing AndAlso Not objReader7.IsClosed Then objReader7.Close()
 
         If objConnection.State = ConnectionState.Open Then
             objConnection.Close()
