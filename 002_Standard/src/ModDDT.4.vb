@@ -107,6 +107,8 @@ Errore:
                                      DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & _
                                      " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & _
                                      " - Descrizione Tecnica: " & Err.Description & vbNewLine)
+        If myReader IsNot Nothing AndAlso Not myReader.IsClosed Then myReader.Close()
+        If (objConnection.State = ConnectionState.Open) Then objConnection.Close()
 
     End Sub
     ''' <summary>
@@ -172,6 +174,8 @@ Errore:
                                      DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & _
                                      " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & _
                                      " - Descrizione Tecnica: " & Err.Description & vbNewLine)
+        If myReader IsNot Nothing AndAlso Not myReader.IsClosed Then myReader.Close()
+        If (objConnection.State = ConnectionState.Open) Then objConnection.Close()
 
     End Sub
 
