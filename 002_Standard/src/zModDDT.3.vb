@@ -40,8 +40,8 @@ Partial Public Class zModDDT
         e.Graphics.DrawImage(ArcImg.PictureBox1.Image, 0, 0, 800, 1200)
 
         ' From here any error jumps to L0 and skips the rest of the page. HasMorePages stays
-        ' False, so the print job ends after this page, the connection is left open and the paging
-        ' state is not reset for the next print.
+        ' False, so the print job ends after this page and the paging state is not reset for the
+        ' next print.
         On Error GoTo L0
         SQL = "Select * FROM DatiDDT"
         CMD_DDT = New MySqlCommand(SQL, objConnection)
@@ -52,7 +52,9 @@ Partial Public Class zModDDT
         ' When the logo exists, the company lines go below it in a small font. Otherwise they
         ' start at the top in a larger one.
         If File.Exists(vPathImage) Then   ' se esiste l'immagine
-            e.Graphics.DrawImage(Image.FromFile(vPathImage), 40, 10, 200, 100)
+            Dim logo As Image = Image.FromFile(vPathImage)
+            e.Graphics.DrawImage(logo, 40, 10, 200, 100)
+            logo.Dispose()
 
             datoStringa = Rs_DDT(1).ToString  'ragione sociale
             e.Graphics.DrawString(datoStringa, Font7B, Brushes.Black, 40, 111)
@@ -301,6 +303,16 @@ L0:
             System.IO.File.AppendAllText(sFileName,
                 Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - " & "Descrizione Tecnica: " & Err.Description & vbCrLf)
         End If
+
+        If Rs_DDT IsNot Nothing AndAlso Not Rs_DDT.IsClosed Then Rs_DDT.Close()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
+
+        If Font8 IsNot Nothing Then Font8.Dispose()
+        If Font10 IsNot Nothing Then Font10.Dispose()
+        If Font9B IsNot Nothing Then Font9B.Dispose()
+        If Font12 IsNot Nothing Then Font12.Dispose()
+        If Font16B IsNot Nothing Then Font16B.Dispose()
+        If Font7B IsNot Nothing Then Font7B.Dispose()
 
     End Sub
 
