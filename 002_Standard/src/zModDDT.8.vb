@@ -320,9 +320,9 @@ chiudixerrore:
     End Sub
 
     Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
-        ' CDbl raises on non-numeric text, and this handler has no error trap.
         If TextBox12.Text = "" Then Exit Sub
-        Dim Prezzo As Double = CDbl(TextBox12.Text)
+        Dim Prezzo As Double
+        If Not Double.TryParse(TextBox12.Text, Prezzo) Then Exit Sub
         Dim aliquota As Integer
         Dim cat As String = ComboBox3.Text
         Dim prezzonetto As Double
