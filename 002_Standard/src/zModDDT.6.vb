@@ -33,6 +33,7 @@ Partial Public Class zModDDT
         Dim giorno1, mese, anno1 As Integer
         Dim sSqlr As String
         Dim ID_DUP As Integer
+        On Error GoTo GestioneErrore
         cmd = New MySqlCommand
 
         If objConnection.State = ConnectionState.Closed Then
@@ -351,6 +352,7 @@ Partial Public Class zModDDT
 
         'Aggiornamento registro operazioni
 
+GestioneErrore:
         If (objConnection.State = ConnectionState.Open) Then
             objConnection.Close()
         Else
