@@ -126,6 +126,9 @@ Partial Public Class zModDDT
 errorHandler:
         MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
         File.AppendAllText(Application.StartupPath & "\Error.log", Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
+        If objDBReader IsNot Nothing AndAlso Not objDBReader.IsClosed Then objDBReader.Close()
+        If reader IsNot Nothing AndAlso Not reader.IsClosed Then reader.Close()
+        If objConnectionbis.State = ConnectionState.Open Then objConnectionbis.Close()
         Exit Sub
     End Sub
 #End Region
@@ -152,6 +155,7 @@ errorHandler:
             PrintPreviewDialog1.Document.PrinterSettings.PrinterName = Principale.TextBox8.Text
         End If
         PrintPreviewDialog1.ShowDialog()
+        PrintPreviewDialog1.Dispose()
 
         Exit Sub
     End Sub
