@@ -91,11 +91,13 @@ Partial Public Class zModDDT
 
         End If
 ' This label is also reached on success. Err.Number tells the two cases apart. On error the jump
-' skips the Close above, so the connection can stay open.
+' skips the Close above, so the reader and the connection are closed here.
 Gestione:
         If Err.Number <> 0 Then
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             File.AppendAllText(Application.StartupPath & "\Error.log", Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
+            If analisiReader IsNot Nothing AndAlso Not analisiReader.IsClosed Then analisiReader.Close()
+            If (objConnection.State = ConnectionState.Open) Then objConnection.Close()
         Else
 
         End If
@@ -136,6 +138,8 @@ Gestione:
         If Err.Number <> 0 Then
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             File.AppendAllText(Application.StartupPath & "\Error.log", Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
+            If analisiReader IsNot Nothing AndAlso Not analisiReader.IsClosed Then analisiReader.Close()
+            If (objConnection.State = ConnectionState.Open) Then objConnection.Close()
         Else
 
         End If
