@@ -158,7 +158,7 @@ Partial Public Class zModPreventivo
         report12D.Close()
 
         ' The issuer data is copied only when DatiPreventivi holds exactly one row. With zero or
-        ' several rows the heading fields stay empty strings.
+        ' several rows the stored heading is left as it is.
         If contapren = 1 Then
 
             'Prelevamento Dati
@@ -193,25 +193,21 @@ Partial Public Class zModPreventivo
 
             report12E.Close()
 
-
+            str = "UPDATE IntestazionePreventivi SET Nome=@nome,Via=@via,N=@n,CAP=@cap,Citta=@citta,Stato=@stato,Piva=@piva,CF=@cf,Reg=@reg,Logo=@logo WHERE Fattura=@fattura"
+            Dim rs12B As New MySql.Data.MySqlClient.MySqlCommand(str, objConnection)
+            rs12B.Parameters.AddWithValue("@nome", descrize1)
+            rs12B.Parameters.AddWithValue("@via", descrize2)
+            rs12B.Parameters.AddWithValue("@n", descrize21)
+            rs12B.Parameters.AddWithValue("@cap", descrize22)
+            rs12B.Parameters.AddWithValue("@citta", descrize23)
+            rs12B.Parameters.AddWithValue("@stato", descrize24)
+            rs12B.Parameters.AddWithValue("@piva", descrize25)
+            rs12B.Parameters.AddWithValue("@cf", anna99)
+            rs12B.Parameters.AddWithValue("@reg", descrize9)
+            rs12B.Parameters.AddWithValue("@logo", descrize241)
+            rs12B.Parameters.AddWithValue("@fattura", ID11)
+            Dim mmds12Bax As MySql.Data.MySqlClient.MySqlDataAdapter = rs12B.ExecuteScalar
         End If
-
-        ' This runs whether or not the heading was read above. When DatiPreventivi did not hold
-        ' exactly one row, it writes empty strings over the heading.
-        str = "UPDATE IntestazionePreventivi SET Nome=@nome,Via=@via,N=@n,CAP=@cap,Citta=@citta,Stato=@stato,Piva=@piva,CF=@cf,Reg=@reg,Logo=@logo WHERE Fattura=@fattura"
-        Dim rs12B As New MySql.Data.MySqlClient.MySqlCommand(str, objConnection)
-        rs12B.Parameters.AddWithValue("@nome", descrize1)
-        rs12B.Parameters.AddWithValue("@via", descrize2)
-        rs12B.Parameters.AddWithValue("@n", descrize21)
-        rs12B.Parameters.AddWithValue("@cap", descrize22)
-        rs12B.Parameters.AddWithValue("@citta", descrize23)
-        rs12B.Parameters.AddWithValue("@stato", descrize24)
-        rs12B.Parameters.AddWithValue("@piva", descrize25)
-        rs12B.Parameters.AddWithValue("@cf", anna99)
-        rs12B.Parameters.AddWithValue("@reg", descrize9)
-        rs12B.Parameters.AddWithValue("@logo", descrize241)
-        rs12B.Parameters.AddWithValue("@fattura", ID11)
-        Dim mmds12Bax As MySql.Data.MySqlClient.MySqlDataAdapter = rs12B.ExecuteScalar
 
 
         'Prelevamento ID Cliente
