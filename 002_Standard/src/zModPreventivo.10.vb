@@ -58,7 +58,7 @@ Partial Public Class zModPreventivo
                         ' 20: (100 + (100 - 20/2) * 10/100) * 2 - 20 = 198. That is the net 180
                         ' plus VAT 18, so VAT is charged on the price after the per-unit share of
                         ' the discount.
-                        montot = Math.Round(((((y + ((y - (sconto / qty)) * iiiik / 100)) * qty)) - 0) - sconto, 2, MidpointRounding.AwayFromZero)
+                        montot = Math.Round(If(qty = 0, (y * qty + (y * qty - sconto) * iiiik / 100) - sconto, ((((y + ((y - (sconto / qty)) * iiiik / 100)) * qty)) - 0) - sconto), 2, MidpointRounding.AwayFromZero)
                         DataGridView1.Rows(dimx).Cells(8).Value = montot
                     Else ' NON ho lo sconto a Valore
                         ' Cell 7 is zero in this branch, so this is the price plus VAT, rounded
@@ -243,11 +243,11 @@ errHand:
             iiiiik = 3 : appoPer = FIVA4
         End If
 
-        DataGridView2.Rows(iiiiik).Cells(0).Value = (DataGridView2.Rows(iiiiik).Cells(0).Value + DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value) * 1
+        DataGridView2.Rows(iiiiik).Cells(0).Value = DataGridView2.Rows(iiiiik).Cells(0).Value + (DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value * 1)
         ' Multiplying by 1 turns the cell value into a number, so + adds it instead of joining two
         ' strings.
         DataGridView2.Rows(iiiiik).Cells(2).Value = DataGridView2.Rows(iiiiik).Cells(2).Value + (DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value * 1)
-        DataGridView2.Rows(iiiiik).Cells(3).Value = (DataGridView2.Rows(iiiiik).Cells(3).Value + DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(8).Value) * 1
+        DataGridView2.Rows(iiiiik).Cells(3).Value = DataGridView2.Rows(iiiiik).Cells(3).Value + (DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(8).Value * 1)
 
         DataGridView3.Rows(0).Cells(0).Value = DataGridView3.Rows(0).Cells(0).Value + (DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value * 1)
         DataGridView3.Rows(0).Cells(1).Value = DataGridView3.Rows(0).Cells(1).Value + (DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(8).Value * 1)
