@@ -98,7 +98,7 @@ Partial Public Class ModPreventivo
                     ' The fixed amount is spread over the quantity before the percentage is
                     ' applied to the unit price. With price 10, amount 4, quantity 2 and 20%: (10
                     ' + (10 - 2) * 20 / 100) * 2 - 4 = 19,20.
-                    SCA7 = Math.Round((SCA1 + (((SCA1 - (SCA2 / SCA3)) * SCA4) / 100)) * SCA3 - SCA2, 2, MidpointRounding.AwayFromZero)
+                    SCA7 = Math.Round(If(SCA3 = 0, (SCA1 * SCA3 + (SCA1 * SCA3 - SCA2) * SCA4 / 100) - SCA2, (SCA1 + (((SCA1 - (SCA2 / SCA3)) * SCA4) / 100)) * SCA3 - SCA2), 2, MidpointRounding.AwayFromZero)
                     DataGridView1.Rows(r).Cells(8).Value = SCA7
                 Else
                     scontointero = PERCENTUALEsconto * 100
@@ -419,14 +419,14 @@ L0:     If Err.Number <> 0 Then
     Private Sub TextBox1_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox1.TextChanged
         ' Months 4, 6, 9 and 11 allow 30 days. February allows 29 in every year, and the other
         ' months allow 31. The text is compared as a number.
-        If (ComboBox9.Text = 11 Or ComboBox9.Text = 9 Or ComboBox9.Text = 4 Or ComboBox9.Text = 6) And TextBox1.Text <> "" Then
+        If (Val(ComboBox9.Text) = 11 Or Val(ComboBox9.Text) = 9 Or Val(ComboBox9.Text) = 4 Or Val(ComboBox9.Text) = 6) And IsNumeric(TextBox1.Text) Then
             If TextBox1.Text > 30 Then
                 ' Setting the text raises TextChanged again, but the new value is within the
                 ' limit, so it stops there.
                 TextBox1.Text = "30"
             End If
-        ElseIf TextBox1.Text <> "" Then
-            If ComboBox9.Text = 2 Then
+        ElseIf IsNumeric(TextBox1.Text) Then
+            If Val(ComboBox9.Text) = 2 Then
                 If Int(TextBox1.Text) > 29 Then
                     TextBox1.Text = "29"
                 End If
