@@ -127,9 +127,9 @@ Partial Public Class zModPreventivo
                     RitornoF = Math.Round(((ScontoFinale * percentuale) / 100), 2, MidpointRounding.AwayFromZero)
 
                     ' Worked example with Aliquota 10, Quantità 3, ScontoIvato 6 and percentuale
-                    ' 22: (10 + (10 - 6/3) * 22/100) * 3 - 6 = 29.28. If Quantità is zero, the
-                    ' Double division gives infinity or NaN instead of raising an error.
-                    SommaSconti = (CDbl(((Aliquota + (((Aliquota - (ScontoIvato / Quantità)) * percentuale) / 100)) * Quantità) - ScontoIvato))
+                    ' 22: (10 + (10 - 6/3) * 22/100) * 3 - 6 = 29.28. If Quantità is zero, the same
+                    ' expression is taken with the quantity multiplied through.
+                    SommaSconti = If(Quantità = 0, (Aliquota * Quantità + (Aliquota * Quantità - ScontoIvato) * percentuale / 100) - ScontoIvato, (CDbl(((Aliquota + (((Aliquota - (ScontoIvato / Quantità)) * percentuale) / 100)) * Quantità) - ScontoIvato)))
                     appoggio8 = Math.Round(SommaSconti, 2, MidpointRounding.AwayFromZero)
 
                     DataGridView1.Rows(i).Cells(8).Value = appoggio8
@@ -541,16 +541,16 @@ ERRORE:
     ''' </summary>
     Private Sub TextBox1_TextChanged(sender As Object, e As EventArgs) Handles TextBox1.TextChanged
 
-        If (ComboBox9.Text = 11 Or ComboBox9.Text = 9 Or ComboBox9.Text = 4 Or ComboBox9.Text = 6) And TextBox1.Text <> "" Then
+        If (Val(ComboBox9.Text) = 11 Or Val(ComboBox9.Text) = 9 Or Val(ComboBox9.Text) = 4 Or Val(ComboBox9.Text) = 6) And IsNumeric(TextBox1.Text) Then
 
             If TextBox1.Text > 30 Then
                 TextBox1.Text = "30"
 
             End If
 
-        ElseIf TextBox1.Text <> "" Then
+        ElseIf IsNumeric(TextBox1.Text) Then
 
-            If ComboBox9.Text = 2 Then
+            If Val(ComboBox9.Text) = 2 Then
 
 
                 ' Int drops any fraction before the comparison with 29.
