@@ -230,7 +230,7 @@ Partial Public Class ModPreventivo
 
             Else
                 Double.TryParse(TextBox12.Text, prezzo)
-                prezzo = (Math.Round(prezzo, 3, MidpointRounding.AwayFromZero)).ToString & PUNTI
+                prezzo = Math.Round(prezzo, 3, MidpointRounding.AwayFromZero)
                 ' Full price = round(price + cell 9 * rate / 100 - deposit, 2) * quantity, rounded
                 ' again. Example: price 10, rate 22, deposit 0 and quantity 3 give 12,2 * 3 =
                 ' 36,6.
