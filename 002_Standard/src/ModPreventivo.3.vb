@@ -566,6 +566,12 @@ L0:
         ' The error is shown and a line is appended to Error.log in the program's startup folder.
         ' The print page ends without setting HasMorePages here.
         If Not Err.Number = 0 Then
+            STARTC = 0
+            ENDC = 0
+            NumPagParziale = 1
+            NumeroRighe = DataGridView1.Rows.Count
+            NumPagine = Int(1 + (DataGridView1.Rows.Count / 20 - 0.01))
+            RIGHEfatte = 0
 
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & _
                    "Contattare il Fornitore del Software per segnalare l'errore.")
