@@ -259,12 +259,20 @@ trappola:
     End Sub
     ''' <summary>
     ''' The optional controls stay visible, with ComboBox6 locked, while any line has rate 0. The
-    ''' loop stops at the first such line. With no lines the loop does not run and the current state
-    ''' is kept.
+    ''' loop stops at the first such line. With no lines the controls are hidden and ComboBox6 is
+    ''' unlocked.
     ''' </summary>
     Private Sub controlloartiva()
         Dim scorroriga As Integer
         scorroriga = 0
+        If DataGridView1.RowCount = 0 Then
+            ARTIVA = 0
+            ComboBox6.Enabled = True
+            ComboBox6.Visible = False
+            TextBox13.Visible = False
+            Label17.Visible = False
+            Label18.Visible = False
+        End If
 
         For scorroriga = 0 To DataGridView1.RowCount - 1
             ' Zero-rate lines store Integer 0 in cell 6. The loose comparison with "0" matches
