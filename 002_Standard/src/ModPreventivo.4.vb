@@ -343,10 +343,8 @@ Errore:
         d = TextBox12.Text
 
         a = TextBox14.Text
-        b = TextBox12.Text
+        b = (TextBox12.Text * 1.0) * TextBox10.Text
 
-        ' Unlike the text handlers, this check compares TextBox14 with TextBox12 alone, not with
-        ' TextBox12 times TextBox10.
         If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And a <= b Then
             Button5.Enabled = True
         Else
