@@ -125,7 +125,7 @@ Err_:
             ' Gross price plus VAT on the net unit price, times quantity, minus the discount,
             ' which equals net plus VAT on net. Example: price 100, qty 2, discount 20, rate 22
             ' gives (100 + 90 × 0,22) × 2 − 20 = 219,60.
-            Vot = Math.Round((((prezzounitario + (prezzounitario - (costounitario / pezzi)) * fiva / 100) * pezzi) - costounitario), 2, MidpointRounding.AwayFromZero)
+            Vot = Math.Round(If(pezzi = 0, (prezzounitario * pezzi + (prezzounitario * pezzi - costounitario) * fiva / 100) - costounitario, (((prezzounitario + (prezzounitario - (costounitario / pezzi)) * fiva / 100) * pezzi) - costounitario)), 2, MidpointRounding.AwayFromZero)
 
             DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(8).Value = Vot
         Else
@@ -358,7 +358,7 @@ Err_:
         ' OleDb binds "?" placeholders by position, so the parameter name is not used for
         ' matching.
         objCommand.Parameters.AddWithValue("@CodInterno", cod)
-        Dim objReader As OleDbDataReader
+        Dim objReader As OleDbDataReader = Nothing
         objReader = objCommand.ExecuteReader
         ' If no product matches, Read returns False and the Item calls below raise an error
         ' handled at Err_.
@@ -371,6 +371,8 @@ Err_:
         If objConnection.State = ConnectionState.Open Then objConnection.Close()
 Err_:
         If Err.Number <> 0 Then
+            If objReader IsNot Nothing AndAlso Not objReader.IsClosed Then objReader.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim err_file As String = Application.StartupPath & "\Error.log"
             System.IO.File.AppendAllText(err_file, Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
