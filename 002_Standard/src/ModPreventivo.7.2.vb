@@ -6,8 +6,8 @@ Partial Public Class ModPreventivo
 
     ''' <summary>
     ''' Loads the quote chosen by number in ComboBox7 and year in ComboBox1. Any error shows a
-    ''' message, is appended to Error.log and ends the load, leaving the connection as it was when
-    ''' the error happened.
+    ''' message, is appended to Error.log and ends the load, closing the open reader and the
+    ''' connection.
     ''' </summary>
     Private Sub riempifattura()
         On Error GoTo Errore
@@ -323,6 +323,8 @@ Errore:
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbNewLine & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim MyFile As String = Application.StartupPath & "\Error.log"
             File.AppendAllText(MyFile, DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbNewLine)
+            If objdatareader IsNot Nothing AndAlso Not objdatareader.IsClosed Then objdatareader.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             Exit Sub
         End If
     End Sub
