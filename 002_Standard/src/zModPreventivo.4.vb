@@ -411,7 +411,7 @@ Err_routine:
         'che è costo ingrosso * per il numero in UM * le quantità in espositori + numero spedizioni * costi spedizione come ulteriore costo ve
         On Error Resume Next
         PRZVEN = CDbl(TextBox14.Text)
-        NEWIMPXING = CDbl(TextBox12.Text)
+        NEWIMPXING = CDbl(TextBox12.Text) * 1 * CDbl(TextBox10.Text)
         If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And PRZVEN <= NEWIMPXING Then
             Button5.Enabled = True
         Else
