@@ -10,8 +10,8 @@ Partial Public Class ModRicevutaFiscale
 #Region "STAMPA N°2 Carta Bianca Intestata -----------------------------------------------"
     ''' <summary>
     ''' Prints one page per call. Paging state lives in STARTC, ENDC, NumPagParziale, NumPagine,
-    ''' RIGHEfatte and NumeroRighe, so it carries over from one page to the next and is reset only
-    ''' after the last page.
+    ''' RIGHEfatte and NumeroRighe, so it carries over from one page to the next and is reset
+    ''' after the last page or after an error.
     ''' </summary>
     Private Sub PrintDocument2_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument2.PrintPage
         ' Until the background is drawn, errors are skipped silently, including a failure to open
@@ -40,7 +40,7 @@ Partial Public Class ModRicevutaFiscale
         e.Graphics.DrawImage(Arcimg.PictureBox1.Image, 0, 0, 800, 1200)
 
         ' From here on, an error jumps to errH. Nothing more is drawn on the page, and the paging
-        ' state is not advanced or reset.
+        ' state is reset.
         On Error GoTo errH
         'Recupero Dati Ditta
         Dim sqlDati As String = "Select * FROM DatiFatture"
@@ -85,7 +85,9 @@ Partial Public Class ModRicevutaFiscale
         ' When the logo file exists, the shop details are printed small under the logo. Otherwise
         ' they are printed in bold at the top, with wider spacing.
         If System.IO.File.Exists(Logo) Then
-            e.Graphics.DrawImage(System.Drawing.Image.FromFile(Logo), 40, 10, 200, 100)
+            Dim imgLogo As System.Drawing.Image = System.Drawing.Image.FromFile(Logo)
+            e.Graphics.DrawImage(imgLogo, 40, 10, 200, 100)
+            imgLogo.Dispose()
 
             'SOCIETA-----------------------
             a = cmdReader(1).ToString
@@ -147,6 +149,7 @@ Partial Public Class ModRicevutaFiscale
         Dim DataFatt As Date
         ' The day/month/year text is parsed with the current culture's date format.
         DataFatt = CDate(GIORNO & "/" & ComboBox9.Text & "/" & ComboBox1.Text)
+        If Err.Number <> 0 Then GoTo errH
         On Error GoTo errH
         'TIPO DOCUMENTO
         a = "Ricevuta Fiscale"
@@ -596,6 +599,14 @@ Partial Public Class ModRicevutaFiscale
 ' logged.
 errH:
         If Err.Number <> 0 Then
+            If cmdReader IsNot Nothing AndAlso Not cmdReader.IsClosed Then cmdReader.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
+            STARTC = 0
+            ENDC = 0
+            NumPagParziale = 1
+            NumeroRighe = DataGridView1.Rows.Count
+            NumPagine = Int(1 + (((DataGridView1.Rows.Count / 20) - 0.01)))
+            RIGHEfatte = 0
             ' The user sees the error number and the form name. Full details go to the log.
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim fileReader As String
