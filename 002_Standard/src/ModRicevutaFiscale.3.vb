@@ -43,7 +43,9 @@ Partial Public Class ModRicevutaFiscale
         ' With a logo, the header is set in small bold text under it, 10 units apart. Without one,
         ' larger bold text starts at the top, 25 units apart.
         If Exists(PathLogo) Then
-            e.Graphics.DrawImage(Image.FromFile(PathLogo), 40, 10, 200, 100)
+            Dim imgLogo As Image = Image.FromFile(PathLogo)
+            e.Graphics.DrawImage(imgLogo, 40, 10, 200, 100)
+            imgLogo.Dispose()
             Testo = drParameters(1).ToString
             e.Graphics.DrawString(Testo, StileNonGrasseto, Brushes.Black, 40, 111)
             Testo = drParameters(2).ToString & "   N° " & drParameters(3).ToString
@@ -81,9 +83,10 @@ Partial Public Class ModRicevutaFiscale
         e.Graphics.DrawString(Testo, TestFont, Brushes.Black, 640, 175)
 
         On Error Resume Next
-        ' Day, month and year are joined as d/m/y text. If the conversion fails the error is
-        ' skipped and DataI keeps the Date default.
+        ' Day, month and year are joined as d/m/y text. If the conversion fails the page ends at
+        ' Errore.
         DataI = GIORNO & "/" & ComboBox9.Text & "/" & ComboBox1.Text
+        If Err.Number <> 0 Then GoTo Errore
         On Error GoTo Errore
 
 
@@ -550,9 +553,15 @@ Partial Public Class ModRicevutaFiscale
         Exit Sub
 Errore:
         ' HasMorePages is not set on this path, so unless it was already set true the job ends
-        ' with this page. The error is shown and a dated line is appended to Error.log in the
-        ' startup folder.
+        ' with this page. The reader and connection are closed and the paging state is reset.
+        ' The error is shown and a dated line is appended to Error.log in the startup folder.
         If Err.Number <> 0 Then
+            If drParameters IsNot Nothing AndAlso Not drParameters.IsClosed Then drParameters.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
+            STARTC = 0
+            ENDC = 0
+            NumPagParziale = 1
+            RIGHEfatte = 0
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             AppendAllText(Application.StartupPath & "\Error.log", Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbNewLine)
         End If
