@@ -60,7 +60,7 @@ Partial Public Class ModPreventivo
                         ' The rate applies only to the unit price minus the per-unit share of cell
                         ' 7. Example: price 100, quantity 2, cell 7 = 10, rate 22 gives (100 + 95
                         ' * 22 / 100) * 2 - 10 = 231,80.
-                        vatot = Math.Round(((vaimp + (((vaimp - (vctot / vqta)) * ceil) / 100)) * vqta) - vctot, 2, MidpointRounding.AwayFromZero)
+                        vatot = Math.Round(If(vqta = 0, (vaimp * vqta + (vaimp * vqta - vctot) * ceil / 100) - vctot, ((vaimp + (((vaimp - (vctot / vqta)) * ceil) / 100)) * vqta) - vctot), 2, MidpointRounding.AwayFromZero)
                         DataGridView1.Rows(ciclo).Cells(8).Value = vatot
                     Else
                         ' The unit gross is rounded first and then multiplied by quantity, and the
