@@ -106,7 +106,7 @@ Partial Public Class ModPreventivo
             Dim importoIva As Object
             ' For example, price 10, discount 2, quantity 2 and rate 22 give (10 + (10 - 1) * 22 /
             ' 100) * 2 - 2 = 21,96.
-            importoIva = Math.Round(((iva) + (iva - (impl / itel)) * AA / 100) * itel - impl, 2, MidpointRounding.AwayFromZero)
+            importoIva = Math.Round(If(itel = 0, (iva * itel + (iva * itel - impl) * AA / 100) - impl, ((iva) + (iva - (impl / itel)) * AA / 100) * itel - impl), 2, MidpointRounding.AwayFromZero)
             DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(8).Value = importoIva
         Else
             ITE = 0
