@@ -104,9 +104,9 @@ err_aggiornatotali:
             Dim imponibile_unitarioareale As Double = Math.Round(((imponibile_unitario * prezzo_unitario) - quantita), 2, MidpointRounding.AwayFromZero)
             Dim importoiva As Double = Math.Round(((imponibile_unitarioareale * iva) / 100), 2, MidpointRounding.AwayFromZero)
             ' Algebraically this is (cell 9 * cell 1 - cell 7) * (1 + iva/100), rounded once. For
-            ' example, 10, 2, 1 and 22 give (20 - 1) * 1,22 = 23,18. A zero in cell 1 raises
-            ' nothing here, because Double division yields Infinity or NaN.
-            Dim importoivato = Math.Round(((imponibile_unitario + ((imponibile_unitario - (quantita / prezzo_unitario)) * iva / 100)) * prezzo_unitario) - quantita, 2, MidpointRounding.AwayFromZero)
+            ' example, 10, 2, 1 and 22 give (20 - 1) * 1,22 = 23,18. A zero in cell 1 takes the
+            ' same expression with the quantity multiplied through.
+            Dim importoivato = Math.Round(If(prezzo_unitario = 0, (imponibile_unitario * prezzo_unitario + (imponibile_unitario * prezzo_unitario - quantita) * iva / 100) - quantita, ((imponibile_unitario + ((imponibile_unitario - (quantita / prezzo_unitario)) * iva / 100)) * prezzo_unitario) - quantita), 2, MidpointRounding.AwayFromZero)
             DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(8).Value = importoivato
         Else
             ' This branch is used when TextBox14 is 0. Here cell 7 is taken off each unit before
