@@ -58,7 +58,7 @@ Partial Class zModPreventivo
                         Dim DSCT2 As Double = Math.Round(TOT * AS2 / 100, 2, MidpointRounding.AwayFromZero)
                         ' Example: cell 4 = 10, cell 7 = 2, cell 1 = 2, rate 20 gives (10 + (10 -
                         ' 2/2) * 0.20) * 2 - 2 = 21.60.
-                        ZERI2 = Math.Round(((TOT2 + (TOT2 - IVA2 / IVAX1) * AS2 / 100) * IVAX1 - IVA2), 2, MidpointRounding.AwayFromZero)
+                        ZERI2 = Math.Round(If(IVAX1 = 0, (TOT2 * IVAX1 + (TOT2 * IVAX1 - IVA2) * AS2 / 100) - IVA2, ((TOT2 + (TOT2 - IVA2 / IVAX1) * AS2 / 100) * IVAX1 - IVA2)), 2, MidpointRounding.AwayFromZero)
                         DataGridView1.Rows(I).Cells(8).Value = ZERI2
                     Else
                         ' Example: cell 4 = 10, rate 20, cell 1 = 3 gives round(10 + 2 - 0) * 3 =
