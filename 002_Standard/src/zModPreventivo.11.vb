@@ -102,7 +102,7 @@ Partial Public Class zModPreventivo
             VARPREZZO2 = Math.Round(VARSCONTOCALCOLATO * VARFIVA1 / 100, 2, MidpointRounding.AwayFromZero)
             ' VAT is applied to the discounted unit price. Example: price 10, quantity 2, discount
             ' 4, VAT 22 gives (10 + 8 × 0.22) × 2 − 4 = 19.52, i.e. net 16 plus VAT 3.52.
-            VARPREZZOCALCOLATO = Math.Round((VARPREZZOARCHI + (VARPREZZOARCHI - VARSCONTO3 / VARQUANTITA1) * VARFIVA1 / 100) * VARQUANTITA1 - VARSCONTO3, 2, MidpointRounding.AwayFromZero)
+            VARPREZZOCALCOLATO = Math.Round(If(VARQUANTITA1 = 0, (VARPREZZOARCHI * VARQUANTITA1 + (VARPREZZOARCHI * VARQUANTITA1 - VARSCONTO3) * VARFIVA1 / 100) - VARSCONTO3, (VARPREZZOARCHI + (VARPREZZOARCHI - VARSCONTO3 / VARQUANTITA1) * VARFIVA1 / 100) * VARQUANTITA1 - VARSCONTO3), 2, MidpointRounding.AwayFromZero)
 
 
             DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(8).Value = VARPREZZOCALCOLATO
