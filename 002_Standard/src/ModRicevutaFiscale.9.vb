@@ -262,9 +262,9 @@ errHand:
         End Select
         ' Righe riepilogo
 
-        DataGridView2.Rows(posizione).Cells(0).Value = (DataGridView2.Rows(posizione).Cells(0).Value + DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value) * 1
+        DataGridView2.Rows(posizione).Cells(0).Value = DataGridView2.Rows(posizione).Cells(0).Value + (DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value * 1)
         DataGridView2.Rows(posizione).Cells(2).Value = DataGridView2.Rows(posizione).Cells(2).Value + (DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value * 1)
-        DataGridView2.Rows(posizione).Cells(3).Value = (DataGridView2.Rows(posizione).Cells(3).Value + DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(8).Value) * 1
+        DataGridView2.Rows(posizione).Cells(3).Value = DataGridView2.Rows(posizione).Cells(3).Value + (DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(8).Value * 1)
 
         ' Every line adds to these grand totals, whatever its rate.
         DataGridView3.Rows(0).Cells(0).Value = DataGridView3.Rows(0).Cells(0).Value + (DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value * 1)
