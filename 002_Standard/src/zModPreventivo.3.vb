@@ -513,6 +513,12 @@ Errore:
         Font16Bold.Dispose()
         Font7Bold.Dispose()
         If Err.Number <> 0 Then
+            STARTC = 0
+            ENDC = 0
+            NumPagParziale = 1
+            NumeroRighe = Me.DataGridView1.Rows.Count
+            NumPagine = Int(1 + (DataGridView1.Rows.Count / 20 - 0.01))
+            RIGHEfatte = 0
             MsgBox("Unexpected error" & CStr(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             ' Appends one line per error to Error.log in the application folder, creating the file
             ' if it does not exist.
