@@ -91,10 +91,11 @@ Partial Public Class zModRicevutaFiscale
         Dim strCodFatt As String = TextBox9.Text
         e.Graphics.DrawString(strCodFatt, f, Brushes.Black, 640, 175)
 
-        ' An invalid day, month or year makes the conversion fail silently, and d keeps its
-        ' default date. The string is read in the current culture's date order.
+        ' An invalid day, month or year makes the conversion fail and the page end at
+        ' ErrorHandler. The string is read in the current culture's date order.
         On Error Resume Next
         d = CStr(GIORNO) + "/" + ComboBox9.Text + "/" + ComboBox1.Text
+        If Err.Number <> 0 Then GoTo ErrorHandler
         On Error GoTo ErrorHandler
 
         Dim strTipoFattura As String = "Ricevuta Fiscale"
@@ -544,6 +545,12 @@ ErrorHandler:
         If Err.Number <> 0 Then
             If rstcassa IsNot Nothing AndAlso Not rstcassa.IsClosed Then rstcassa.Close()
             If objConnection.State = ConnectionState.Open Then objConnection.Close()
+            STARTC = 0
+            ENDC = 0
+            NumPagParziale = 1
+            NumeroRighe = DataGridView1.Rows.Count
+            NumPagine = Int(1 + ((DataGridView1.Rows.Count / 20) - 0.01))
+            RIGHEfatte = 0
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & _
                 "Contattare il Fornitore del Software per segnalare l'errore.")
             ' Inserisci in un file di log
