@@ -124,10 +124,11 @@ Partial Public Class zModRicevutaFiscale
 
         Dim datavisualizzata As String
         ' The date is built from text and converted with the current culture, so the
-        ' day/month/year order relies on that culture. If conversion fails, DataOdierna keeps its
-        ' default value and printing goes on.
+        ' day/month/year order relies on that culture. If conversion fails, the page ends at
+        ' Errore.
         On Error Resume Next
         DataOdierna = GIORNO & "/" & ComboBox9.Text & "/" & ComboBox1.Text
+        If Err.Number <> 0 Then GoTo Errore
         On Error GoTo Errore
         datavisualizzata = "Ricevuta Fiscale"
         e.Graphics.DrawString(datavisualizzata, fntngr, System.Drawing.Brushes.Black, 40, 175)
