@@ -209,7 +209,7 @@ L0:
 
         End If
 
-        If ComboBox1.Text = "Amministratore" Then
+        If ComboBox1.Text = "Amministratore" AndAlso intUtente2 = 0 Then
 
             Dim strPassReal As String
             TextBox3.Text = TextBox3.Text.Replace("'", "''")
@@ -286,6 +286,8 @@ L0:
 
 L0:
         If Err.Number <> 0 Then
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
+            If objConnection2.State = ConnectionState.Open Then objConnection2.Close()
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbNewLine & "Contattare il Fornitore del Software per segnalare l'errore.")
             File.AppendAllText(Application.StartupPath & "\Error.log", (Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " " & "Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbNewLine))
             Exit Sub
