@@ -243,7 +243,7 @@ dserr:
             objAdapter_r = objComando_I.ExecuteScalar
         End If
 
-        If ComboBox1.Text = "Amministratore" Then
+        If ComboBox1.Text = "Amministratore" AndAlso cmdCountU = 0 Then
             'Aggiornamento Database amministratore
             sqlRead = "SELECT * FROM Utente WHERE (Nome=@Nome AND Password=@Password)"
             Comando_Amministratore = New MySqlCommand(sqlRead, objConnection)
@@ -318,6 +318,7 @@ dserr:
         If objConnection.State = ConnectionState.Open Then
             objConnection.Close()
         End If
+        If objConnection2.State = ConnectionState.Open Then objConnection2.Close()
     End Sub
 
     Public Function Codifica(ByVal carattere, ByVal posizione)
