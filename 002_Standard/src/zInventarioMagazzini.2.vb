@@ -378,6 +378,10 @@ Partial Public Class zInventarioMagazzini
         End If
 
         If objConnection.State = ConnectionState.Closed Then objConnection.Open()
+        Font5.Dispose()
+        Font5b.Dispose()
+        Font6.Dispose()
+        Font7.Dispose()
 ' Normal completion also falls through to this label. The Err.Number check keeps the message and
 ' the log entry to real errors only.
 PROC_ERR:
