@@ -61,9 +61,9 @@ Public Class zLettere
                     Parola += Carattere
                     Exit Do
                 End If
-                If Parola.Length > ConteggioCaratteri Then Exit Do
                 Carattere = Testo.Substring(i, 1)
                 Parola += Carattere
+                If Parola.Length > ConteggioCaratteri Then Exit Do
                 i += 1
             Loop
 
@@ -76,7 +76,7 @@ Public Class zLettere
             End If
 
 
-            If i + 1 > Testo.Length - 1 Then
+            If conta = 0 AndAlso i + 1 > Testo.Length - 1 Then
                 Riga = RowStringa.TrimEnd(" ")
             End If
 
@@ -134,6 +134,7 @@ Public Class zLettere
         ENDC = 0
         RIGHEfatte = 0
         RigaI = 0
+        NumPagParziale = 1
         If DataGridView3.Rows.Count = 0 Then
             NumPagine = 1
             NumeroRighe = 0
@@ -158,6 +159,7 @@ Public Class zLettere
         ' The connection is closed at the end of every page and reopened here for the next one.
         If objConnection.State = ConnectionState.Closed Then objConnection.Open()
         Dim PaginaCorrente As Integer = 0
+        Dim drDati As MySql.Data.MySqlClient.MySqlDataReader = Nothing
         Dim ARTfont = New Font("Arial", 8)
         Dim normalfont = New Font("Arial", 10)
         Dim boldfont = New Font("Arial", 11, FontStyle.Bold)
@@ -173,7 +175,7 @@ Public Class zLettere
                 Dim sqlDati As String
                 sqlDati = "Select * FROM DatiFatture"
                 Dim cmdDati As MySql.Data.MySqlClient.MySqlCommand = New MySql.Data.MySqlClient.MySqlCommand(sqlDati, objConnection)
-                Dim drDati As MySql.Data.MySqlClient.MySqlDataReader = cmdDati.ExecuteReader()
+                drDati = cmdDati.ExecuteReader()
                 drDati.Read()
                 ' The DatiFatture columns are read by position: 1 to 9 make up the header text and
                 ' 10 holds the logo file path. Changing the table's column order changes what gets
@@ -183,7 +185,9 @@ Public Class zLettere
                 ' With a logo, the 200x100 image fills 50 to 150, so the text goes below it in the
                 ' small font. Without a logo, the bold text starts at 50.
                 If File.Exists(LogoAzienda) Then
-                    e.Graphics.DrawImage(Image.FromFile(LogoAzienda), 90, 50, 200, 100)
+                    Dim Logo As Image = Image.FromFile(LogoAzienda)
+                    e.Graphics.DrawImage(Logo, 90, 50, 200, 100)
+                    Logo.Dispose()
 
                     Dim Stringa = ""
                     Stringa = drDati(1).ToString()
@@ -290,6 +294,7 @@ Public Class zLettere
             NumPagParziale = NumPagParziale + 1
         End If
         If objConnection.State = ConnectionState.Open Then objConnection.Close()
+        ARTfont.Dispose() : normalfont.Dispose() : boldfont.Dispose() : titlefont.Dispose() : titlefontM.Dispose() : intestazione.Dispose()
 
 
 ' Normal flow also falls into this label, so the Err.Number check is what separates success from
@@ -302,6 +307,9 @@ errore:
             Dim percorso As String
             percorso = Application.StartupPath & "\Error.log"
             File.AppendAllText(percorso, Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbNewLine)
+            If drDati IsNot Nothing Then drDati.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
+            ARTfont.Dispose() : normalfont.Dispose() : boldfont.Dispose() : titlefont.Dispose() : titlefontM.Dispose() : intestazione.Dispose()
             Exit Sub
         End If
 
@@ -310,7 +318,7 @@ errore:
 #End Region
     Private Sub Lettere_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
         Call controlloDS()
-        Call RiempiDestinatario()
+        If Not Me.IsDisposed Then Call RiempiDestinatario()
 
     End Sub
 
@@ -343,7 +351,7 @@ errore:
             End If
         Else
             MsgBox("I dati del cliente sono stati rimossi dal Database!!!", MsgBoxStyle.Critical)
-            TextBox2.Text = " " & vbCr & " " & vbCr & " " & vbCr
+            TextBox4.Text = " " & vbCr & " " & vbCr & " " & vbCr
         End If
 
 
