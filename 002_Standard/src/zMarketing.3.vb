@@ -236,6 +236,7 @@ Partial Public Class zMarketing
 
             MyData40.Close()
 
+            Progr = -1
             For j As Integer = 0 To DataGridView6.Rows.Count - 1
 
                 ' This finds the grid row whose supplier ID in column 0 matches. The grid must
@@ -247,6 +248,8 @@ Partial Public Class zMarketing
                 End If
 
             Next
+
+            If Progr < 0 Then Continue For
 
             ' A received movement adds to the received columns at purchase price, raises the net
             ' quantity and lowers the net value. A sold movement does the opposite at sale price.
