@@ -210,6 +210,7 @@ ErrorHandler:
     End Sub
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+        If ComboBox1.SelectedIndex < 0 Then Exit Sub
         ' Nothing is written unless the user confirms.
         Dim Risposta As Integer = MsgBox("Salvare le modifiche del magazzino " & ComboBox1.Text & "?", MsgBoxStyle.YesNo)
 
