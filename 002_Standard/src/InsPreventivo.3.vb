@@ -15,7 +15,7 @@ Partial Public Class InsPreventivo
         '******************************************************************************************************************************
         If objConnection.State = ConnectionState.Closed Then
             ' The connection is opened on every page and closed again near the end of the handler.
-            ' The error path to L0 skips that close.
+            ' The error path to L0 closes it there.
             objConnection.Open()
         End If
 
@@ -60,7 +60,9 @@ Partial Public Class InsPreventivo
         ' they are printed larger from the top, 25 points apart.
         If System.IO.File.Exists(PathLogo) Then
             '******************************************************************************************************************************
-            e.Graphics.DrawImage(Image.FromFile(PathLogo), 40, 10, 200, 100)
+            Dim ImgLogo As Image = Image.FromFile(PathLogo)
+            e.Graphics.DrawImage(ImgLogo, 40, 10, 200, 100)
+            ImgLogo.Dispose()
             '******************************************************************************************************************************
             Testo = rd(1).ToString
             e.Graphics.DrawString(Testo, FontTesto8B, Brushes.Black, 40, 111)
@@ -569,6 +571,8 @@ Partial Public Class InsPreventivo
         End If
 L0:
         If Err.Number <> 0 Then
+            If rd IsNot Nothing AndAlso Not rd.IsClosed Then rd.Close()
+            If (objConnection.State = ConnectionState.Open) Then objConnection.Close()
             ' Msgbox is an easy way to show an error, however you may wish to
             ' log this error or handle it in some other manner
             MsgBox("Unexpected error" + Err.Number.ToString + " in Form " + Me.Name.ToString + vbCrLf + "Contattare il Fornitore del Software per segnalare l'errore.")
