@@ -91,7 +91,9 @@ Partial Public Class zInsPreventivo
         aImg = objReader.Item(10)
 
         If System.IO.File.Exists(aImg) Then
-            e.Graphics.DrawImage(System.Drawing.Image.FromFile(aImg), 40, 10, 200, 100)
+            Dim ImgLogo As System.Drawing.Image = System.Drawing.Image.FromFile(aImg)
+            e.Graphics.DrawImage(ImgLogo, 40, 10, 200, 100)
+            ImgLogo.Dispose()
             bb = objReader.Item(1).ToString
             e.Graphics.DrawString(bb, Fontx6, System.Drawing.Brushes.Black, 40, 111)
             bb = objReader.Item(2).ToString + "   N° " + objReader.Item(3).ToString
@@ -645,6 +647,8 @@ Partial Public Class zInsPreventivo
 ' Normal flow also falls through to here. Err.Number is then 0 and nothing is shown or logged.
 L0:
         If Err.Number <> 0 Then
+            If objReader IsNot Nothing AndAlso Not objReader.IsClosed Then objReader.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
 
             MsgBox("Unexpected error" + Err.Number.ToString + " in Form " + Me.Name.ToString + vbCrLf + "Contattare il Fornitore del Software per segnalare l'errore.")
 
