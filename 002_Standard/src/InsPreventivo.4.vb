@@ -256,7 +256,7 @@ errore:
         End If
         ' Button9 is enabled for discount values from 0,01 to 100,00. The upper bound 100.01 lets
         ' exactly 100 with two decimals pass.
-        If CDbl(TextBox14.Text) > 0 And CDbl(TextBox14.Text) < 100.01 Then
+        If ridotto > 0 And ridotto < 100.01 Then
             Button9.Enabled = True
         Else
             Button9.Enabled = False
@@ -265,9 +265,9 @@ errore:
     End Sub
     Private Sub ComboBox2_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboBox2.SelectedIndexChanged
         On Error Resume Next
-        ' Here the discount is compared with the price in TextBox12 alone, without the quantity.
+        ' Here the discount is compared with the price in TextBox12 times the quantity.
         Dim ridotto As Double = CDbl(TextBox14.Text)
-        Dim IMPONIBILEmerce As Double = CDbl(TextBox12.Text)
+        Dim IMPONIBILEmerce As Double = CDbl(TextBox12.Text) * 1 * CDbl(TextBox10.Text)
 
         If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And ridotto <= IMPONIBILEmerce Then
             Button5.Enabled = True
