@@ -312,7 +312,7 @@ errore:
         End If
         ' The discount button is enabled for values above 0 up to 100,00, since 100,01 fails "<
         ' 100.01".
-        If CType(TextBox14.Text, Double) > 0 And CType(TextBox14.Text, Double) < 100.01 Then
+        If ScontoInput > 0 And ScontoInput < 100.01 Then
             Button9.Enabled = True
         Else
             Button9.Enabled = False
@@ -323,9 +323,9 @@ errore:
         On Error Resume Next
         Dim ScontoInput As Double = CType(TextBox14.Text, Double)
 
-        Dim Totale As Double = CType(TextBox12.Text, Double)
+        Dim Totale As Double = TextBox12.Text * 1 * TextBox10.Text
 
-        ' Here the discount is compared with the price in TextBox12 alone.
+        ' Here the discount is compared with the price in TextBox12 times the quantity.
         If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And ScontoInput <= Totale Then
             Button5.Enabled = True
 
