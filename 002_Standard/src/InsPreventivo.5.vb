@@ -91,7 +91,7 @@ Errore:
         ' partly filled.
         DataGridView1.Rows.Add(1)
         Dim miovar, ivaret As Object
-
+        If Not IsNumeric(TextBox14.Text) Then TextBox14.Text = "0"
 
         ' Exactly one comma means the price already has decimals; otherwise ",00" is appended, so
         ' "12" becomes "12,00" while "12,5" stays as it is.
@@ -130,8 +130,8 @@ Errore:
         Else
             miovar = ",00"
         End If
-        ' Multiplying by 1 forces a numeric conversion, so an empty or non-numeric discount raises
-        ' an error here.
+        ' Multiplying by 1 forces a numeric conversion; an empty or non-numeric discount was set to
+        ' 0 above.
         DataGridView1.Rows.Item(DataGridView1.Rows.Count - 1).Cells(7).Value = 1 * TextBox14.Text & miovar 'sconto totale
         ' Example: quantity 2 at price 12,50 gives 25.
         DataGridView1.Rows.Item(DataGridView1.Rows.Count - 1).Cells(5).Value = DataGridView1.Rows.Item(DataGridView1.Rows.Count - 1).Cells(1).Value * DataGridView1.Rows.Item(DataGridView1.Rows.Count - 1).Cells(4).Value ' costo * quantita
