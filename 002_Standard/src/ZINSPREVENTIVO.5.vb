@@ -109,6 +109,7 @@ errore:
         DataGridView1.Rows.Add(1)
 
         Dim punto As Object = ""
+        If Not IsNumeric(TextBox14.Text) Then TextBox14.Text = "0"
         Dim totriga As Double
         Dim scontonrig As Double
         Dim imoninclsc As Double
