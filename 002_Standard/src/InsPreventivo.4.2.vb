@@ -63,6 +63,7 @@ Err_Renamed:
         DataGridView1.Rows.Add(1)
         Dim divisorevirgola As String, preunitario As Double, qta As Double
         Dim ivaaliquota As Integer, ivavalore As Double, sommarighe As Double
+        If Not IsNumeric(TextBox14.Text) Then TextBox14.Text = "0"
         Dim moltiplicaA As Double, moltiplicaB As Double, moltiplicaC
         ' Exactly one comma means the user typed decimals. Otherwise ",00" is added to the shown
         ' text. Example: "12" becomes "12,00" and "12,5" stays "12,5".
@@ -95,8 +96,8 @@ Err_Renamed:
         Else
             divisorevirgola = ",00"
         End If
-        ' Multiplying by 1 turns the discount text into a number. Non-numeric text raises an error
-        ' and goes to the handler.
+        ' Multiplying by 1 turns the discount text into a number; an empty or non-numeric discount
+        ' was set to 0 above.
         DataGridView1.Rows((DataGridView1.Rows.Count) - 1).Cells(7).Value = (1 * TextBox14.Text) & divisorevirgola
         ' Cell 5 is quantity times the 2-place price, before discount and VAT.
         DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(5).Value = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(1).Value * DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(4).Value
