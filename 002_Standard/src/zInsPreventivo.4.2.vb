@@ -72,6 +72,7 @@ Partial Public Class zInsPreventivo
         Dim scontoE1, scontoT1, scontoefinalio, moltiplicazioneprezzofinale As Double
         Dim prezzofinale2
         Try
+            If Not IsNumeric(TextBox14.Text) Then TextBox14.Text = "0"
             DataGridView1.Rows.Add(1)
             ' Exactly one comma means the price already has decimals. Otherwise ",00" is appended
             ' to the stored text, so "12" is stored as "12,00".
@@ -106,8 +107,7 @@ Partial Public Class zInsPreventivo
             Else
                 aggiuncentesimo = ",00"
             End If
-            ' CDbl raises on empty or non-numeric text. The row added above then stays in the grid
-            ' with only the cells filled so far.
+            ' An empty or non-numeric discount was set to 0 above, so CDbl does not raise here.
             DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value = ((1 * CDbl(TextBox14.Text)) & aggiuncentesimo) 'sconti
             ' The line net is cell 1 times the 2-decimal price. The quantity in cell 3 takes no
             ' part in it.
