@@ -163,10 +163,8 @@ Public Class Documenti
                          Scegli(preventivo, "ComboBox4", 0)
                          Riga(preventivo, "1", "Occhiali", "80,00", "22")
                          Clic(preventivo, "Button2")
-                         ' The notice of a client not in the register, then the usual ones.
-                         Assert.AreEqual(3, messaggi.Count, String.Join(" / ", messaggi))
-                         StringAssert.StartsWith("I Dati del Cliente sono stati rimossi dal DataBase!", messaggi(0))
-                         Assert.AreEqual({"Preventivo emesso", "Si desidera stampare 2 copie del preventivo appena emesso?"}, messaggi.Skip(1).ToArray())
+                         ' A client typed by hand was never in the register: no notice of its removal, only the usual messages.
+                         Assert.AreEqual({"Preventivo emesso", "Si desidera stampare 2 copie del preventivo appena emesso?"}, messaggi.ToArray())
                      End Sub)
         Assert.AreEqual("Gialli|Marco", Leggi(False, "SELECT Cognome,Nome FROM ClientePreventivo"))
         Assert.AreEqual("Occhiali|1", Leggi(False, "SELECT Descrizione,Quantità FROM ContenutoPreventivo"))

@@ -228,7 +228,7 @@ Partial Public Class InsPreventivo
             esito = comand5.ExecuteScalar()
         Else
 
-            If codcliente = 0 Then
+            If codcliente <> 0 Then
                 MsgBox("I Dati del Cliente sono stati rimossi dal DataBase!" &
                        Chr(13) & "La fattura sarà emessa con i dati visualizzati.", MsgBoxStyle.Exclamation)
             End If
@@ -352,6 +352,7 @@ Partial Public Class InsPreventivo
 
 Error_Handler:
         If Err.Number <> 0 Then
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf &
                    "Contattare il Fornitore del Software per segnalare l'errore.")
             File.AppendAllText(Application.StartupPath & "\Error.log",
