@@ -205,7 +205,7 @@ Partial Public Class zInsPreventivo
 
 
         Else
-            If IDCliente = 0 Then
+            If IDCliente <> 0 Then
 
                 MsgBox("I Dati del Cliente sono stati rimossi dal DataBase!" & vbCr & "La fattura sarà emessa con i dati visualizzati.", MsgBoxStyle.Exclamation)
             End If
@@ -333,13 +333,13 @@ Partial Public Class zInsPreventivo
         If objConnection.State = ConnectionState.Open Then
             objConnection.Close()
         End If
-        ' The reset is skipped when an error jumps to L0. Immediata then stays 1, and the
-        ' connection stays open.
+        ' The reset is skipped when an error jumps to L0. Immediata then stays 1.
         Immediata = 0
 
 
 ' Also reached on success, with Err.Number 0, in which case nothing is logged.
 L0:     If Err.Number <> 0 Then
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString() & " in Form " & Me.Name.ToString() & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim strErrorLog As String = Application.StartupPath & "\Error.log"
 
