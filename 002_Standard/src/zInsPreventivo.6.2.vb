@@ -208,9 +208,7 @@ Partial Public Class zInsPreventivo
             Nat3.Parameters.AddWithValue("@Intestazione", Intestaz)
             DataAdapter5 = Nat3.ExecuteScalar
         Else
-            ' ClienteFall is a string compared with 0, so the warning appears only for ID "0". A
-            ' selected customer missing from Anagrafica gets no warning.
-            If ClienteFall = 0 Then
+            If ClienteFall <> 0 Then
                 MsgBox("I Dati del Cliente sono stati rimossi dal DataBase!" & vbCr & "La fattura sarà emessa con i dati visualizzati.", MsgBoxStyle.Exclamation)
             End If
             Dim Intestaz As Object
@@ -331,6 +329,7 @@ Partial Public Class zInsPreventivo
 ' folder. Nothing after the failing statement runs.
 Err:    'This is where you would put code to handle a possible error 
         If Err.Number Then
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" + Err.Number.ToString + " in Form " + Me.Name.ToString + vbNewLine & _
             "Contattare il Fornitore del Software per segnalare l'errore.")
             System.IO.File.AppendAllText(Application.StartupPath & "\Error.log", Now.Day.ToString + "/" + Now.Month.ToString + "/" + Now.Year.ToString + " Ora:" & Now.Hour & ":" + DateTime.Now.Minute.ToString + " - Error Number: " + Err.Number.ToString + " Line:" & Err.Erl & " in Form " + Me.Name.ToString + " - Descrizione Tecnica: " + Err.Description + vbNewLine)
