@@ -248,7 +248,7 @@ Partial Public Class InsPreventivo
             DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(8).Value = importonet
         Else
             Double.TryParse(TextBox12.Text, prezzounitario)
-            Dim prezzottmp As Double = Math.Round(prezzounitario, 3, MidpointRounding.AwayFromZero) & cifredec
+            Dim prezzottmp As Double = Math.Round(prezzounitario, 3, MidpointRounding.AwayFromZero)
             ' Without a discount: (price + price × rate / 100 − discount) × quantity. Example:
             ' price 10, rate 22, quantity 2 gives 24,4.
             DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(8).Value = Math.Round(Math.Round(prezzottmp + DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(4).Value * (DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(6).Value / 100) - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value, 2, MidpointRounding.AwayFromZero) * DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(1).Value, 2, MidpointRounding.AwayFromZero)
