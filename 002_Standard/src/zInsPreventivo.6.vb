@@ -129,6 +129,8 @@ ControllaErrori:
         ' The normal path falls through into this label too, so Err.Number is 0 there and nothing
         ' is shown or logged.
         If Err.Number <> 0 Then
+            If objDataReader IsNot Nothing AndAlso Not objDataReader.IsClosed Then objDataReader.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             'mostra il messaggio di errore con il numero
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & _
                    vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
