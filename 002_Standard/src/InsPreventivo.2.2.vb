@@ -163,7 +163,7 @@ GESTIONE_ERRORI:
             VarTesto = "SELECT ID,RagioneSociale,Cognome,Nome FROM Anagrafica ORDER BY RagioneSociale, Cognome, Nome"     'creo la query SQL
             objCommand2 = New OleDb.OleDbCommand(VarTesto, objConnection)
             OjbDataReader = objCommand2.ExecuteReader       'faccio la read del mio oggetto di tipo connessione e del mio comando prepararato sopra
-
+            ReDim CLIENTE(LenCLIENTE - 1)
             For Count = 0 To LenCLIENTE - 1
                 OjbDataReader.Read()
                 ' Customers with a company name show as "RagioneSociale (Cognome Nome)". Those
@@ -175,7 +175,6 @@ GESTIONE_ERRORI:
                 End If
                 ' CLIENTE(i) holds the ID of the customer shown at ComboBox1 item i. Both are
                 ' filled in the same loop and the same sort order, so the mapping stays aligned.
-                ' CLIENTE must already have at least LenCLIENTE slots.
                 CLIENTE(Count) = OjbDataReader.Item(0)
             Next
             OjbDataReader.Close()
