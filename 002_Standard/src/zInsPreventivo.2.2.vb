@@ -116,6 +116,7 @@ gest:
             strSQL = "SELECT ID,RagioneSociale,Cognome,Nome FROM Anagrafica ORDER BY RagioneSociale, Cognome, Nome"
             cmd = New MySqlCommand(strSQL, objConnection)
             dr = cmd.ExecuteReader
+            ReDim CLIENTE(nRecord - 1)
             For i As Integer = 0 To nRecord - 1
                 dr.Read()
                 ' Company entries show the company name followed by surname and first name in
@@ -137,6 +138,7 @@ gest:
         If Err.Number <> 0 Then
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             System.IO.File.AppendAllText(Application.StartupPath & "\Error.log", Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " " & "Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             Exit Sub
         End If
     End Sub
