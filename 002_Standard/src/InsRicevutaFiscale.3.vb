@@ -25,6 +25,7 @@ Partial Public Class InsRicevutaFiscale
         Dim myFont3 As System.Drawing.Font
         Dim myFont4 As System.Drawing.Font
         Dim myFont5 As System.Drawing.Font
+        Dim logo As System.Drawing.Image = Nothing
 
         ' The connection is opened for each page and closed again below once the page is drawn.
         If objConnection.State = ConnectionState.Closed Then
@@ -71,7 +72,8 @@ Partial Public Class InsRicevutaFiscale
         ' With a logo file, the letterhead uses 7-point text in 10-unit steps under the
         ' 100-unit-high image. Without one, it uses 11-point bold from y 20 in 25-unit steps.
         If File.Exists(percorso) = True Then
-            e.Graphics.DrawImage(System.Drawing.Bitmap.FromFile(percorso), 40, 10, 200, 100)
+            logo = System.Drawing.Bitmap.FromFile(percorso)
+            e.Graphics.DrawImage(logo, 40, 10, 200, 100)
 
             scritta = Lettore(1).ToString
             e.Graphics.DrawString(scritta, myFont5, Brushes.Black, 40, 111)
@@ -201,9 +203,9 @@ Partial Public Class InsRicevutaFiscale
                     RIGHEfatte = RIGHEfatte + 1
                 Else
                     ' This is the number of chunks for a long description. A 50-character text
-                    ' gives Int(50 / 35) + 1 = 2 chunks, 35 characters then 15, each on its own
+                    ' gives Int((50 + 34) / 35) = 2 chunks, 35 characters then 15, each on its own
                     ' line.
-                    FF1 = Int(DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length / 35) + 1
+                    FF1 = Int((DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length + 34) / 35)
                     Rigo = 0
                     For IndexRighe As Integer = 0 To FF1 - 1
                         If DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length > (((IndexRighe + 1) * 35)) Then
@@ -306,12 +308,12 @@ Partial Public Class InsRicevutaFiscale
                 If ii = DataGridView1.RowCount - 1 Then
 
                     ' This copy keeps the digits up to one place after the comma and is used only
-                    ' to estimate width and choose padding; the full value is what gets drawn. For
+                    ' to estimate width; padding follows the full value, which is what gets drawn. For
                     ' example, 12,5 gives "12,5". A whole number has no comma, so IndexOf returns
                     ' -1 and the copy is just its first character.
                     strTotaleIva1 = TotaleIva1.ToString.Substring(0, TotaleIva1.ToString.IndexOf(",") + 2)
                     If UBound(Split(TotaleIva1, ",", -1, CompareMethod.Binary)) = 1 Then
-                        If strTotaleIva1.LastIndexOf(",") = (strTotaleIva1.Length - 2) Then
+                        If TotaleIva1.ToString.LastIndexOf(",") = (TotaleIva1.ToString.Length - 2) Then
 
                             Offset = 10
                             Arrotonda = "0"
@@ -346,7 +348,7 @@ Partial Public Class InsRicevutaFiscale
 
                     strTotaleIva2 = TotaleIva2.ToString.Substring(0, TotaleIva2.ToString.IndexOf(",") + 2)
                     If UBound(Split(TotaleIva2, ",", -1, CompareMethod.Binary)) = 1 Then
-                        If strTotaleIva2.LastIndexOf(",") = (strTotaleIva2.Length - 2) Then
+                        If TotaleIva2.ToString.LastIndexOf(",") = (TotaleIva2.ToString.Length - 2) Then
 
                             Offset = 10
                             Arrotonda = "0"
@@ -377,7 +379,7 @@ Partial Public Class InsRicevutaFiscale
                     Iva2 = Math.Round(Iva2, 2, MidpointRounding.AwayFromZero)
                     hh = Iva2.ToString.Substring(0, Iva2.ToString.IndexOf(",") + 2)
                     If UBound(Split(Iva2, ",", -1, CompareMethod.Binary)) = 1 Then
-                        If hh.LastIndexOf(",") = (hh.Length - 2) Then
+                        If Iva2.ToString.LastIndexOf(",") = (Iva2.ToString.Length - 2) Then
 
                             Offset = 10
                             Arrotonda = "0"
@@ -400,7 +402,7 @@ Partial Public Class InsRicevutaFiscale
                     e.Graphics.DrawString(Iva2 & Arrotonda, myFont1, Brushes.Black, 300 - Int(hh.ToString.Length) * 5 + Offset, 895)
                     strTotaleIva3 = TotaleIva3.ToString.Substring(0, TotaleIva3.ToString.IndexOf(",") + 2)
                     If UBound(Split(TotaleIva3, ",", -1, CompareMethod.Binary)) = 1 Then
-                        If strTotaleIva3.LastIndexOf(",") = (strTotaleIva3.Length - 2) Then
+                        If TotaleIva3.ToString.LastIndexOf(",") = (TotaleIva3.ToString.Length - 2) Then
 
                             Offset = 10
                             Arrotonda = "0"
@@ -427,7 +429,7 @@ Partial Public Class InsRicevutaFiscale
                     Iva3 = Math.Round(Iva3, 2, MidpointRounding.AwayFromZero)
                     strIVA3 = Iva3.ToString.Substring(0, Iva3.ToString.IndexOf(",") + 2)
                     If UBound(Split(Iva3, ",", -1, CompareMethod.Binary)) = 1 Then
-                        If strIVA3.LastIndexOf(",") = (strIVA3.Length - 2) Then
+                        If Iva3.ToString.LastIndexOf(",") = (Iva3.ToString.Length - 2) Then
 
                             Offset = 10
                             Arrotonda = "0"
@@ -450,7 +452,7 @@ Partial Public Class InsRicevutaFiscale
                     e.Graphics.DrawString(Iva3 & Arrotonda, myFont1, Brushes.Black, 300 - Int(strIVA3.ToString.Length) * 5 + Offset, 917)
                     strTotaleIva4 = TotaleIva4.ToString.Substring(0, TotaleIva4.ToString.IndexOf(",") + 2)
                     If UBound(Split(strTotaleIva4, ",", -1, CompareMethod.Binary)) = 1 Then
-                        If strTotaleIva4.LastIndexOf(",") = (strTotaleIva4.Length - 2) Then
+                        If TotaleIva4.ToString.LastIndexOf(",") = (TotaleIva4.ToString.Length - 2) Then
 
                             Offset = 10
                             Arrotonda = "0"
@@ -478,7 +480,7 @@ Partial Public Class InsRicevutaFiscale
                     Strminch = Iva4.ToString.Substring(0, Iva4.ToString.IndexOf(",") + 2)
                     If UBound(Split(Iva4, ",", -1, CompareMethod.Binary)) = 1 Then
 
-                        If Strminch.LastIndexOf(",") = (Strminch.Length - 2) Then
+                        If Iva4.ToString.LastIndexOf(",") = (Iva4.ToString.Length - 2) Then
 
                             Offset = 10
                             Arrotonda = "0"
@@ -509,7 +511,7 @@ Partial Public Class InsRicevutaFiscale
 
             Strministr = GrandTotaleImposta.ToString.Substring(0, GrandTotaleImposta.ToString.IndexOf(",") + 2)
             If UBound(Split(GrandTotaleImposta, ",", -1, CompareMethod.Binary)) = 1 Then
-                If Strministr.LastIndexOf(",") = (Strministr.Length - 2) Then
+                If GrandTotaleImposta.ToString.LastIndexOf(",") = (GrandTotaleImposta.ToString.Length - 2) Then
 
                     Offset = 10
                     Arrotonda = "0"
@@ -534,7 +536,7 @@ Partial Public Class InsRicevutaFiscale
             GrandTotale = TotaleIva1 + TotaleIva2 + TotaleIva3 + TotaleIva4
             strGrandTotale = GrandTotale.ToString.Substring(0, GrandTotale.ToString.IndexOf(",") + 2)
             If UBound(Split(GrandTotale, ",", -1, CompareMethod.Binary)) = 1 Then
-                If strGrandTotale.LastIndexOf(",") = (strGrandTotale.Length - 2) Then
+                If GrandTotale.ToString.LastIndexOf(",") = (GrandTotale.ToString.Length - 2) Then
 
                     Offset = 10
                     Arrotonda = "0"
@@ -563,7 +565,7 @@ Partial Public Class InsRicevutaFiscale
 
             strminchHH = GrandTotaleImponibile.ToString.Substring(0, GrandTotaleImponibile.ToString.IndexOf(",") + 2)
             If UBound(Split(GrandTotaleImponibile, ",", -1, CompareMethod.Binary)) = 1 Then
-                If strminchHH.LastIndexOf(",") = (strminchHH.Length - 2) Then
+                If GrandTotaleImponibile.ToString.LastIndexOf(",") = (GrandTotaleImponibile.ToString.Length - 2) Then
 
                     Offset = 10
                     Arrotonda = "0"
@@ -588,7 +590,7 @@ Partial Public Class InsRicevutaFiscale
             strTot = tot.ToString.Substring(0, tot.ToString.IndexOf(",") + 2)
 
             If UBound(Split(tot, ",", -1, CompareMethod.Binary)) = 1 Then
-                If strTot.LastIndexOf(",") = (strTot.Length - 2) Then
+                If tot.ToString.LastIndexOf(",") = (tot.ToString.Length - 2) Then
 
                     Offset = 10
                     Arrotonda = "0"
@@ -699,7 +701,7 @@ Partial Public Class InsRicevutaFiscale
 
 
             ' On the last page, the page counters and line counts are reset for the next print
-            ' run. NumeroRighe counts Int(len / 35) + 1 lines per description. NumPagine = Int(1 +
+            ' run. NumeroRighe counts Int((len + 34) / 35) lines per description, at least 1. NumPagine = Int(1 +
             ' N / R − 0.01), so 40 lines at 20 per page give Int(2,99) = 2 pages and 41 lines give
             ' Int(3,04) = 3.
             e.HasMorePages = False
@@ -708,7 +710,7 @@ Partial Public Class InsRicevutaFiscale
             NumPagParziale = 1
             NumeroRighe = 0
             For tcontaRighe As Integer = 0 To DataGridView1.Rows.Count - 1
-                NumeroRighe = NumeroRighe + (Int(DataGridView1.Rows(tcontaRighe).Cells(3).Value.ToString.Length / 35) + 1)
+                NumeroRighe = NumeroRighe + Math.Max(1, Int((DataGridView1.Rows(tcontaRighe).Cells(3).Value.ToString.Length + 34) / 35))
             Next
             NumPagine = Int(1 + ((NumeroRighe) / (RigheAssegnatePerPagina) - 0.01))
             RIGHEfatte = 0
@@ -726,6 +728,12 @@ Partial Public Class InsRicevutaFiscale
 ' so nothing is shown or logged. Erl returns 0 here because no statement carries a line number.
 L0:
         If Err.Number <> 0 Then
+            e.HasMorePages = False
+            STARTC = 0
+            ENDC = 0
+            NumPagParziale = 1
+            RIGHEfatte = 0
+            RigaI = 0
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             'Log errore
             Dim fileName As String
@@ -734,6 +742,19 @@ L0:
             aText = DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbNewLine
             File.AppendAllText(fileName, aText)
         End If
+        If Lettore IsNot Nothing AndAlso Not Lettore.IsClosed Then
+            Lettore.Close()
+        End If
+        If objConnection.State = ConnectionState.Open Then
+            objConnection.Close()
+        End If
+        If logo IsNot Nothing Then logo.Dispose()
+        If myFont IsNot Nothing Then myFont.Dispose()
+        If myFont1 IsNot Nothing Then myFont1.Dispose()
+        If myFont2 IsNot Nothing Then myFont2.Dispose()
+        If myFont3 IsNot Nothing Then myFont3.Dispose()
+        If myFont4 IsNot Nothing Then myFont4.Dispose()
+        If myFont5 IsNot Nothing Then myFont5.Dispose()
     End Sub
 
 
