@@ -115,6 +115,7 @@ Err_Sub:
                 PrintPreviewDialog1.Document.PrinterSettings.PrinterName = Principale.TextBox8.Text
             End If
             PrintPreviewDialog1.ShowDialog()
+            PrintPreviewDialog1.Dispose()
         Else
             'Numerazione righe ricevute---
             STARTC = 0
@@ -129,9 +130,9 @@ Err_Sub:
                 NumeroRighe = 0 'Serve a sommare il numero delle righe della tabella quando una descrizione eccede della larghezza di riga
                 Dim LL As Integer = 0
                 While LL <= DataGridView1.Rows.Count - 1
-                    ' Each description needs Int(length / 35) + 1 printed lines, so a 40-character
-                    ' text counts as 2 lines and an empty one as 1.
-                    NumeroRighe = NumeroRighe + (Int(DataGridView1.Rows(LL).Cells(3).Value.ToString.Length / 35) + 1)
+                    ' Each description needs Int((length + 34) / 35) printed lines, at least 1, so a
+                    ' 40-character text counts as 2 lines, a 35-character one and an empty one as 1.
+                    NumeroRighe = NumeroRighe + Math.Max(1, Int((DataGridView1.Rows(LL).Cells(3).Value.ToString.Length + 34) / 35))
                     LL = LL + 1
                 End While
                 ' Pages hold 20 lines only when no description wraps; if any description wraps, a
@@ -153,6 +154,7 @@ Err_Sub:
                 PrintPreviewDialog1.Document.PrinterSettings.PrinterName = Principale.TextBox8.Text
             End If
             PrintPreviewDialog1.ShowDialog()
+            PrintPreviewDialog1.Dispose()
         End If
     End Sub
 
