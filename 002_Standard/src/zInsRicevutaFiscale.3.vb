@@ -201,10 +201,10 @@ Partial Public Class zInsRicevutaFiscale
                     RIGHEfatte = RIGHEfatte + 1
                 Else
                     ' A description of 35 characters or more is drawn in 35-character chunks, one
-                    ' slot each. For 80 characters this gives Int(80/35)+1 = 3 chunks: 0-34, 35-69
+                    ' slot each. For 80 characters this gives Int((80+34)/35) = 3 chunks: 0-34, 35-69
                     ' and a last chunk of k = 10. y moves on twice, so the amounts and code below
                     ' land on the last chunk's slot.
-                    righedaassegnare = Int(DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length / 35) + 1
+                    righedaassegnare = Int((DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length + 34) / 35)
                     k = 0
                     For f = 0 To righedaassegnare - 1
                         If DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length > ((f + 1) * 35) Then
@@ -293,7 +293,7 @@ Partial Public Class zInsRicevutaFiscale
                     'Aliquota 1
                     ivastr = c.ToString.Substring(0, c.ToString.IndexOf(",") + 2)
                     If UBound(Split(c, ",")) = 1 Then
-                        If ivastr.LastIndexOf(",") = (ivastr.Length - 2) Then
+                        If c.ToString.LastIndexOf(",") = (c.ToString.Length - 2) Then
                             Spazio = 10
                             SpazioStr = "0"
                         ElseIf ivastr.LastIndexOf(",") = (ivastr.Length - 1) Then
@@ -318,7 +318,7 @@ Partial Public Class zInsRicevutaFiscale
                     'Aliquota 2
                     vettoreivastr = a.ToString.Substring(0, a.ToString.IndexOf(",") + 2)
                     If UBound(Split(a, ",")) = 1 Then
-                        If vettoreivastr.LastIndexOf(",") = (vettoreivastr.Length - 2) Then
+                        If a.ToString.LastIndexOf(",") = (a.ToString.Length - 2) Then
                             Spazio = 10
                             SpazioStr = "0"
                         ElseIf vettoreivastr.LastIndexOf(",") = (vettoreivastr.Length - 1) Then
@@ -345,7 +345,7 @@ Partial Public Class zInsRicevutaFiscale
                     vettoreivastr3 = vettore2.ToString.Substring(0, vettore2.ToString.IndexOf(",") + 2)
 
                     If UBound(Split(vettore2, ",")) = 1 Then
-                        If vettoreivastr3.LastIndexOf(",") = (vettoreivastr3.Length - 2) Then
+                        If vettore2.ToString.LastIndexOf(",") = (vettore2.ToString.Length - 2) Then
                             Spazio = 10
                             SpazioStr = "0"
                         ElseIf vettoreivastr3.LastIndexOf(",") = (vettoreivastr3.Length - 1) Then
@@ -364,7 +364,7 @@ Partial Public Class zInsRicevutaFiscale
                     'Aliquota 3
                     vettoreivastr2 = h.ToString.Substring(0, h.ToString.IndexOf(",") + 2)
                     If UBound(Split(h, ",")) = 1 Then
-                        If vettoreivastr2.LastIndexOf(",") = (vettoreivastr2.Length - 2) Then
+                        If h.ToString.LastIndexOf(",") = (h.ToString.Length - 2) Then
                             Spazio = 10
                             SpazioStr = "0"
                         ElseIf vettoreivastr2.LastIndexOf(",") = (vettoreivastr2.Length - 1) Then
@@ -385,7 +385,7 @@ Partial Public Class zInsRicevutaFiscale
                     d = Math.Round(d, 2, MidpointRounding.AwayFromZero)
                     imposteivastr = d.ToString.Substring(0, d.ToString.IndexOf(",") + 2)
                     If UBound(Split(d, ",")) = 1 Then
-                        If imposteivastr.LastIndexOf(",") = (imposteivastr.Length - 2) Then
+                        If d.ToString.LastIndexOf(",") = (d.ToString.Length - 2) Then
                             Spazio = 10
                             SpazioStr = "0"
                         ElseIf imposteivastr.LastIndexOf(",") = (imposteivastr.Length - 1) Then
@@ -405,7 +405,7 @@ Partial Public Class zInsRicevutaFiscale
                     'Aliquota 4
                     imponibilestr4 = b.ToString.Substring(0, b.ToString.IndexOf(",") + 2)
                     If UBound(Split(imponibilestr4, ",")) = 1 Then
-                        If imponibilestr4.LastIndexOf(",") = (imponibilestr4.Length - 2) Then
+                        If b.ToString.LastIndexOf(",") = (b.ToString.Length - 2) Then
                             Spazio = 10
                             SpazioStr = "0"
                         ElseIf imponibilestr4.LastIndexOf(",") = (imponibilestr4.Length - 1) Then
@@ -426,7 +426,7 @@ Partial Public Class zInsRicevutaFiscale
                     vettore1 = Math.Round(vettore1, 2, MidpointRounding.AwayFromZero)
                     vettoreivastr4 = vettore1.ToString.Substring(0, vettore1.ToString.IndexOf(",") + 2)
                     If UBound(Split(vettore1, ",")) = 1 Then
-                        If vettoreivastr4.LastIndexOf(",") = (vettoreivastr4.Length - 2) Then
+                        If vettore1.ToString.LastIndexOf(",") = (vettore1.ToString.Length - 2) Then
                             Spazio = 10
                             SpazioStr = "0"
                         ElseIf vettoreivastr4.LastIndexOf(",") = (vettoreivastr4.Length - 1) Then
@@ -449,7 +449,7 @@ Partial Public Class zInsRicevutaFiscale
             totalefinale = somma1 + somma2 + somma3 + somma4
             totalenestr = totalefinale.ToString.Substring(0, totalefinale.ToString.IndexOf(",") + 2)
             If UBound(Split(totalefinale, ",")) = 1 Then
-                If totalenestr.LastIndexOf(",") = (totalenestr.Length - 2) Then
+                If totalefinale.ToString.LastIndexOf(",") = (totalefinale.ToString.Length - 2) Then
                     Spazio = 10
                     SpazioStr = "0"
                 ElseIf totalenestr.LastIndexOf(",") = (totalenestr.Length - 1) Then
@@ -470,7 +470,7 @@ Partial Public Class zInsRicevutaFiscale
             imponibilestr = sommaimponibile.ToString.Substring(0, sommaimponibile.ToString.IndexOf(",") + 2)
 
             If UBound(Split(sommaimponibile, ",")) = 1 Then
-                If imponibilestr.LastIndexOf(",") = (imponibilestr.Length - 2) Then
+                If sommaimponibile.ToString.LastIndexOf(",") = (sommaimponibile.ToString.Length - 2) Then
                     Spazio = 10
                     SpazioStr = "0"
                 ElseIf imponibilestr.LastIndexOf(",") = (imponibilestr.Length - 1) Then
@@ -513,7 +513,7 @@ Partial Public Class zInsRicevutaFiscale
             sommastr = somma.ToString.Substring(0, somma.ToString.IndexOf(",") + 2)
 
             If UBound(Split(somma, ",")) = 1 Then
-                If sommastr.LastIndexOf(",") = (sommastr.Length - 2) Then
+                If somma.ToString.LastIndexOf(",") = (somma.ToString.Length - 2) Then
                     Spazio = 10
                     SpazioStr = "0"
                 ElseIf sommastr.LastIndexOf(",") = (sommastr.Length - 1) Then
@@ -601,9 +601,9 @@ Partial Public Class zInsRicevutaFiscale
             NumPagParziale = 1
             NumeroRighe = 0
             For riga = 0 To (DataGridView1.Rows.Count - 1)
-                ' Each row takes Int(length/35)+1 slots. An 80-character description takes 3 slots
-                ' and an empty one takes 1.
-                NumeroRighe = NumeroRighe + Int((DataGridView1.Rows(riga).Cells(3).Value.ToString.Length) / 35) + 1
+                ' Each row takes Int((length+34)/35) slots, at least 1. An 80-character description
+                ' takes 3 slots, a 70-character one 2 and an empty one 1.
+                NumeroRighe = NumeroRighe + Math.Max(1, Int((DataGridView1.Rows(riga).Cells(3).Value.ToString.Length + 34) / 35))
             Next
             ' This rounds up without overshooting exact multiples. With 20 slots per page, 40
             ' slots give Int(2.99) = 2 pages and 41 give Int(3.04) = 3. Zero slots give 0.
