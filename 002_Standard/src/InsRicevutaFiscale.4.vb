@@ -93,6 +93,7 @@ Partial Public Class InsRicevutaFiscale
 ' On an error, the user sees a message and one line is appended to Error.log in the program's
 ' folder.
 err_:   If Err.Number <> 0 Then
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbNewLine & _
             "Contattare il Fornitore del Software per segnalare l'errore.")
             File.AppendAllText(Application.StartupPath & "\Error.log", Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" _
@@ -145,6 +146,7 @@ err_:   If Err.Number <> 0 Then
 ' This works the same way as err_ in riempiMisura: falling through on success exits, and an error
 ' shows a message and logs one line.
 err_:   If Err.Number <> 0 Then
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbNewLine & _
             "Contattare il Fornitore del Software per segnalare l'errore.")
             File.AppendAllText(Application.StartupPath & "\Error.log", Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" _
@@ -328,7 +330,7 @@ err_:   If Err.Number <> 0 Then
 
         ' Button9 turns on only for a discount above 0 and below 100.01. With two decimals this
         ' means from 0,01 to 100,00. For example, 100,00 turns it on and 100,01 turns it off.
-        If CDbl(TextBox14.Text) > 0 And CDbl(TextBox14.Text) < 100.01 Then
+        If sconto > 0 And sconto < 100.01 Then
             Button9.Enabled = True
         Else
             Button9.Enabled = False
@@ -340,7 +342,7 @@ err_:   If Err.Number <> 0 Then
         Dim sconto As Double
         sconto = CDbl(TextBox14.Text)
         Dim prezzo As Double
-        prezzo = CDbl(TextBox12.Text)
+        prezzo = CDbl(TextBox12.Text) * 1 * CDbl(TextBox10.Text)
 
         If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And _
             ComboBox2.Text <> "" And ComboBox3.Text <> "" And sconto <= prezzo Then
