@@ -94,6 +94,7 @@ fine:
         ' Any runtime error shows a message and appends one line to Error.log in the startup
         ' folder, with date, time, error number and description.
         If Err.Number <> 0 Then
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
 
 
@@ -141,6 +142,7 @@ fine:
         Exit Sub
 fine:
         If Err.Number <> 0 Then
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
 
 
@@ -267,7 +269,7 @@ fine:
         End If
 
         ' For numeric text, Button9 is enabled for values above 0 up to 100,00.
-        If CDbl(TextBox14.Text) > 0 And CDbl(TextBox14.Text) < 100.01 Then
+        If rrp > 0 And rrp < 100.01 Then
             Button9.Enabled = True
         Else
             Button9.Enabled = False
@@ -276,9 +278,8 @@ fine:
 
     Private Sub ComboBox2_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboBox2.SelectedIndexChanged
         On Error Resume Next
-        ' Here TextBox14 is compared with TextBox12 alone, without the TextBox10 factor.
         Dim rrp As Double = CDbl(TextBox14.Text)
-        Dim rnp As Double = CDbl(TextBox12.Text)
+        Dim rnp As Double = CDbl(TextBox12.Text) * 1 * CDbl(TextBox10.Text)
         If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And rrp <= rnp Then
             Button5.Enabled = True
         Else
