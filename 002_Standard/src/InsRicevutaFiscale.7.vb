@@ -193,7 +193,7 @@ Partial Public Class InsRicevutaFiscale
 
             'Dati fatturazione cliente
             Codice = "INSERT INTO ClienteRicevutaFiscale (Fattura,RagSociale,Cognome,Nome,Via,N,CAP,Città,Piva,CF,Stato,Provincia,Intestazione) " & _
-                    "VALUES (" & ID & ",'" & ConiugeNome & "','" & Cognome & "','" & Nome & "','" & Piva & "','" & Via & "','" & NumCiv & "','" & Cap & "','" & Città & "','" & CodFis & "','" & Stat & "','" & Provincia & "','" & Intestaz & "')"
+                    "VALUES (" & ID & ",'" & ConiugeNome & "','" & Cognome & "','" & Nome & "','" & Piva & "','" & Via & "','" & NumCiv & "','" & Cap & "','" & Stat & "','" & CodFis & "','" & Città & "','" & Provincia & "','" & Intestaz & "')"
             Dim cmdF As New OleDbCommand(Codice, objConnection)
 
             Dim dtrCliFatt As OleDbDataAdapter = cmdF.ExecuteScalar
@@ -366,6 +366,12 @@ errorHandler:
             MsgBox("Unexpected error" & Err.Number & " in Form " & Me.Name.ToString _
                 & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             File.AppendAllText(Application.StartupPath & "\Error.log", Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Now.Hour & ":" & Now.Minute & " - Error Number: " & Err.Number & " Line:" & Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
+            If Not dtr00 Is Nothing AndAlso Not dtr00.IsClosed Then
+                dtr00.Close()
+            End If
+            If objConnection.State = ConnectionState.Open Then
+                Call objConnection.Close()
+            End If
             Exit Sub
         End If
 
