@@ -402,8 +402,8 @@ Partial Public Class InsRicevutaFiscale
         Me.DataGridView1.Rows(Me.DataGridView1.CurrentRow.Index).Cells(5).Value = Me.DataGridView1.Rows(Me.DataGridView1.CurrentRow.Index).Cells(1).Value * Me.DataGridView1.Rows(Me.DataGridView1.CurrentRow.Index).Cells(4).Value
         rescont = Me.DataGridView1.Rows(Me.DataGridView1.CurrentRow.Index).Cells(5).Value - Me.DataGridView1.Rows(Me.DataGridView1.CurrentRow.Index).Cells(7).Value
 
-        ' Int truncates, so a discount under 1, such as 0,50, takes the no-discount branch.
-        If Int(Me.TextBox14.Text) <> 0 Then
+        ' Only a discount of 0 takes the no-discount branch, so one under 1, such as 0,50, is discounted.
+        If CDbl(Me.TextBox14.Text) <> 0 Then
             unitlordo = CDbl(Me.DataGridView1.Rows(Me.DataGridView1.CurrentRow.Index).Cells(9).Value)
             imponibile = CDbl(Me.DataGridView1.Rows(Me.DataGridView1.CurrentRow.Index).Cells(7).Value)
             ritesti = CDbl(Me.DataGridView1.Rows(Me.DataGridView1.CurrentRow.Index).Cells(1).Value)
