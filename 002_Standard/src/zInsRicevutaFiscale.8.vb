@@ -290,7 +290,7 @@ Partial Public Class zInsRicevutaFiscale
 
         Else
             Double.TryParse(TextBox12.Text, PREZZOUNITARIO)
-            PREZZOUNITARIO = (Math.Round(PREZZOUNITARIO, 3, MidpointRounding.AwayFromZero)).ToString & PARTEDOPOLAVIRGOLA
+            PREZZOUNITARIO = Math.Round(PREZZOUNITARIO, 3, MidpointRounding.AwayFromZero)
             ' With no discount, this is (price + VAT) × quantity, each step rounded to 2 decimals.
             ' Example: (10 + 2,20) × 3 = 36,60.
             DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(8).Value = Math.Round(Math.Round((PREZZOUNITARIO + (DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(9).Value * (DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(6).Value / 100))) - (DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value), 2, MidpointRounding.AwayFromZero) * DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(1).Value, 2, MidpointRounding.AwayFromZero)
@@ -316,8 +316,9 @@ gestionerrore:
         cmdEsamePerson = New MySqlCommand(queryEsamePerson, objConnection)
         cmdEsamePerson.Parameters.AddWithValue("@ARTIVA", MODELLO)
         dbReadEsamePerson = cmdEsamePerson.ExecuteReader
-        dbReadEsamePerson.Read()
-        TextBox13.Text = dbReadEsamePerson(0).ToString
+        If dbReadEsamePerson.Read() Then
+            TextBox13.Text = dbReadEsamePerson(0).ToString
+        End If
         dbReadEsamePerson.Close()
         If objConnection.State = ConnectionState.Open Then objConnection.Close()
     End Sub
