@@ -118,6 +118,8 @@ Partial Public Class zInsRicevutaFiscale
 ' error.
 gestisci_errore:
         If Err.Number <> 0 Then
+            If objReader IsNot Nothing AndAlso Not objReader.IsClosed Then objReader.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & _
                                 "Contattare il Fornitore del Software per segnalare l'errore.")
 
