@@ -725,6 +725,7 @@ Partial Public Class ModFattura
 ' Normal flow also arrives here, and Err.Number = 0 means the page finished cleanly. On an error,
 ' a message is shown and one line is appended to Error.log in the startup folder.
 L0:
+        Font0.Dispose() : Font1.Dispose() : Font11b.Dispose() : Font18.Dispose() : font16.Dispose() : font7b.Dispose()
         If Err.Number <> 0 Then
             MsgBox("Unexpected error" + Err.Number.ToString + " in Form " + Me.Name.ToString + vbCrLf + "Contattare il Fornitore del Software per segnalare l'errore.")
 
