@@ -680,6 +680,7 @@ Partial Public Class ModFattura
         If objConnection.State = ConnectionState.Open Then objConnection.Close()
 
 L0:
+        font7.Dispose() : font9.Dispose() : font10.Dispose() : font12.Dispose() : font100.Dispose() : font5.Dispose()
         If Err.Number <> 0 Then
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim myFile As String = Application.StartupPath & "\" & "Error.log"
