@@ -354,6 +354,8 @@ ErrHandler:
 
 
 ErrHandler:
+        If OLERes IsNot Nothing AndAlso Not OLERes.IsClosed Then OLERes.Close()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
         If Err.Number <> 0 Then
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & _
             vbNewLine & "Contattare il Fornitore del Software per segnalare l'errore.")
