@@ -75,6 +75,7 @@ Partial Public Class ModFattura
         Dim xcomando1, xcomando_2 As OleDbCommand
         Dim adattatore, adattatore_2, adattatore_3 As OleDbDataAdapter
 
+        On Error GoTo GestioneErrori
         comando = New OleDbCommand
         If objConnection.State = ConnectionState.Closed Then
             objConnection.Open()
@@ -423,6 +424,7 @@ Partial Public Class ModFattura
 
         ' Errors are appended to Error.log in the application's startup folder, one line each,
         ' dated day/month/year with hour:minute.
+GestioneErrori:
         If Err.Number <> 0 Then ' Controlla se vi sono errori.
             MsgBox("Unexpected error" & Err.Number.ToString() & " in Form " & Me.Name.ToString() & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             ' gestisco gli errori
