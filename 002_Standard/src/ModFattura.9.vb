@@ -297,14 +297,21 @@ errore:
         Dim cmd2 As New OleDbCommand(sql, objConnection)
         ' OleDb binds parameters by position. The "?" name is not matched.
         cmd2.Parameters.AddWithValue("?", ARTIVAA)
-        Dim rdrX As OleDbDataReader
-        rdrX = cmd2.ExecuteReader()
-        ' Only the first matching row is read into TextBox13.
-        rdrX.Read()
-        TextBox13.Text = rdrX(0).ToString()
-        rdrX.Close()
-        If objConnection.State = ConnectionState.Open Then
-            objConnection.Close()
-        End If
+        Dim rdrX As OleDbDataReader = Nothing
+        Try
+            rdrX = cmd2.ExecuteReader()
+            ' Only the first matching row is read into TextBox13.
+            If rdrX.Read() Then
+                TextBox13.Text = rdrX(0).ToString()
+            End If
+        Finally
+            If rdrX IsNot Nothing Then
+                rdrX.Close()
+            End If
+            cmd2.Dispose()
+            If objConnection.State = ConnectionState.Open Then
+                objConnection.Close()
+            End If
+        End Try
     End Sub
 End Class
