@@ -753,6 +753,7 @@ Partial Public Class zModFattura
         If objConnection.State = ConnectionState.Open Then objConnection.Close()
 
 L0:
+        NomeFont.Dispose() : font5.Dispose() : font6.Dispose() : fontTabella.Dispose() : fontPict.Dispose() : fontDati.Dispose()
         ' Successful pages fall through to here too, hence the check on Err.Number. HasMorePages
         ' is set only after all drawing, so an earlier error leaves it False and the job ends.
         If Err.Number <> 0 Then
