@@ -654,6 +654,7 @@ Partial Public Class zModFattura
 ' Normal flow also falls through to this label. Err.Number is 0 then, so nothing is shown or
 ' logged.
 ERR_PrintDocument1_PrintPage:
+        FontSuperSmall.Dispose() : FontSmall.Dispose() : FontBold.Dispose() : FontNormal.Dispose() : FontBig.Dispose() : FontMiniPage.Dispose()
         If Err.Number <> 0 Then
             If DrID IsNot Nothing AndAlso Not DrID.IsClosed Then DrID.Close()
             If Dr IsNot Nothing AndAlso Not Dr.IsClosed Then Dr.Close()
