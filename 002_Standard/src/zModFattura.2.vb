@@ -221,6 +221,7 @@ errorHandler:
                     ' = 2.
                     NumPagine = CInt(Int(1 + (DataGridView1.Rows.Count / 20 - 0.01)))
                 End If
+                If PrintPreviewDialog1 IsNot Nothing Then PrintPreviewDialog1.Dispose()
                 PrintPreviewDialog1 = New PrintPreviewDialog
                 PrintPreviewDialog1.Document = PrintDocument2
                 ' An empty printer name on the main form leaves the document's current printer in
@@ -256,6 +257,7 @@ errorHandler:
                     ' 14 per page gives Int(3.13) = 3, and 28 gives Int(2.99) = 2.
                     NumPagine = CInt(Int(1 + (NumeroRighe / RigheAssegnatePerPagina - 0.01)))
                 End If
+                If PrintPreviewDialog1 IsNot Nothing Then PrintPreviewDialog1.Dispose()
                 PrintPreviewDialog1 = New PrintPreviewDialog
                 PrintPreviewDialog1.Document = PrintDocument1
                 If My.Forms.Principale.TextBox8.Text <> "" Then
