@@ -87,6 +87,7 @@ Partial Public Class zModFattura
         Dim cmd111 As MySqlCommand
         Dim last As Integer
         Dim o As Double
+        Dim Transazione As MySqlTransaction = Nothing
 
         CodiceIban = ""
         TipoPagamento = ""
@@ -106,6 +107,7 @@ Partial Public Class zModFattura
         If Connessione.State = ConnectionState.Closed Then
             Connessione.Open()
         End If
+        Transazione = Connessione.BeginTransaction()
 
         ' These three values are written to Giorno, Mese and Anno in that order, and maxfattura is
         ' also the Anno used to find the row again. Text that is not a number raises an error and
@@ -285,6 +287,7 @@ Partial Public Class zModFattura
             Dim rs55 As MySqlDataAdapter = cmd1555.ExecuteScalar
 
         End If
+        Transazione.Commit()
 
         If Connessione.State = ConnectionState.Open Then
             Connessione.Close()
@@ -300,6 +303,7 @@ ErrorHandler:
         If Not reader Is Nothing AndAlso Not reader.IsClosed Then reader.Close()
         If Not myReader Is Nothing AndAlso Not myReader.IsClosed Then myReader.Close()
         If Not reader133 Is Nothing AndAlso Not reader133.IsClosed Then reader133.Close()
+        If Transazione IsNot Nothing AndAlso Connessione.State = ConnectionState.Open Then Transazione.Rollback()
         If Connessione.State = ConnectionState.Open Then
             Connessione.Close()
         End If
