@@ -307,11 +307,14 @@ MYERR:
         Dim strsqlr As String = "SELECT CONTENUTO FROM ARTIVA WHERE ARTIVA=@artiva"
         Dim cmdr As New MySqlCommand(strsqlr, objConnection)
         cmdr.Parameters.AddWithValue("@artiva", strestesto)
-        Dim readerr As MySqlDataReader = cmdr.ExecuteReader()
-        readerr.Read()
-        TextBox13.Text = readerr.Item(0).ToString
-        readerr.Close()
-        If objConnection.State = ConnectionState.Open Then objConnection.Close()
+        Dim readerr As MySqlDataReader = Nothing
+        Try
+            readerr = cmdr.ExecuteReader()
+            If readerr.Read() Then TextBox13.Text = readerr.Item(0).ToString
+        Finally
+            If readerr IsNot Nothing Then readerr.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
+        End Try
     End Sub
 
 End Class
