@@ -67,6 +67,7 @@ Partial Public Class zModFattura
         LogoSoc = ""
         Provincia = ""
 
+        Try
         Dim Tabellacarrello As New MySqlCommand
 
         ' The connection is opened only if it is closed, so an already open connection is reused.
@@ -423,7 +424,7 @@ Partial Public Class zModFattura
         objcm3mov = objcmn.ExecuteScalar
         'FINE INSERIMENTO NELLA TABELLA OPERAZIONI
         If objConnection.State = ConnectionState.Open Then objConnection.Close()
-
+        Catch ex As Exception
         If objConnection.State = ConnectionState.Open Then objConnection.Close()
 
         If Err.Number <> 0 Then
@@ -434,6 +435,7 @@ Partial Public Class zModFattura
             "Descrizione Tecnica: " & Err.Description & vbCrLf)
             Exit Sub
         End If
+        End Try
     End Sub
 
     Private Sub TextBox15_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox15.KeyPress
