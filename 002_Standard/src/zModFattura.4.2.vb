@@ -9,6 +9,7 @@ Partial Public Class zModFattura
     ''' and closed at the end.
     ''' </summary>
     Private Sub emettifattura()
+        On Error GoTo GestioneErrori
         Dim Data As Date
         Dim x, Y, z As Integer
         Dim cmd1 As MySqlCommand
@@ -374,7 +375,9 @@ Partial Public Class zModFattura
         adattatore10 = cmd14.ExecuteScalar
         If objConnection.State = ConnectionState.Open Then objConnection.Close()
         If objConnection.State = ConnectionState.Open Then objConnection.Close()
+GestioneErrori:
         If Err.Number <> 0 Then
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbNewLine + "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim LogPath As String = Application.StartupPath & "\" & "Error.log"
             ' The day, month and year are also unpadded, and each line is appended to
