@@ -172,13 +172,14 @@ errore:
         Dim strSql = "SELECT CONTENUTO FROM ARTIVA WHERE ARTIVA=@artiva"
         cmd = New MySqlCommand(strSql, objConnection)
         cmd.Parameters.AddWithValue("@artiva", Me.ComboBox6.Text)
-        reader = cmd.ExecuteReader
-        ' This expects a matching ARTIVA row, because Item(0) is read without checking what Read
-        ' returned.
-        reader.Read()
-        Me.TextBox13.Text = (reader.Item(0)).ToString
-        reader.Close()
-        If objConnection.State = ConnectionState.Open Then objConnection.Close()
+        Try
+            reader = cmd.ExecuteReader
+            ' The note is read only when a matching ARTIVA row is found.
+            If reader.Read() Then Me.TextBox13.Text = (reader.Item(0)).ToString
+        Finally
+            If reader IsNot Nothing Then reader.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
+        End Try
 
     End Sub
 
