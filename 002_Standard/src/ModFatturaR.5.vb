@@ -274,6 +274,14 @@ errore:
     ''' </summary>
     Private Sub controlloartiva()
 
+        If DataGridView1.RowCount = 0 Then
+            ARTIVA = 0
+            ComboBox6.Enabled = True
+            ComboBox6.Visible = False
+            TextBox13.Visible = False
+            Label17.Visible = False
+            Label18.Visible = False
+        End If
         For indicerighe = 0 To DataGridView1.RowCount - 1
             If DataGridView1.Rows(indicerighe).Cells(6).Value = "0" Then
                 ARTIVA = 1
@@ -293,13 +301,6 @@ errore:
                 Label18.Visible = False
             End If
         Next
-
-        ARTIVA = 0
-        ComboBox6.Enabled = True
-        ComboBox6.Visible = False
-        TextBox13.Visible = False
-        Label17.Visible = False
-        Label18.Visible = False
 
     End Sub
 

@@ -257,6 +257,14 @@ errgah:
         ' ARTIVA ends at 1 if any row has rate "0", since Exit Sub stops later rows from resetting
         ' it. Otherwise, and also with no rows, ARTIVA is set to 0 and the related fields are
         ' hidden.
+        If DataGridView1.RowCount = 0 Then
+            ARTIVA = 0
+            ComboBox6.Enabled = True
+            ComboBox6.Visible = False
+            TextBox13.Visible = False
+            Label17.Visible = False
+            Label18.Visible = False
+        End If
         For conta = 0 To DataGridView1.RowCount - 1
             If DataGridView1.Rows(conta).Cells(6).Value = "0" Then
                 ARTIVA = 1
@@ -275,13 +283,6 @@ errgah:
                 Label18.Visible = False
             End If
         Next
-
-        ARTIVA = 0
-        ComboBox6.Enabled = True
-        ComboBox6.Visible = False
-        TextBox13.Visible = False
-        Label17.Visible = False
-        Label18.Visible = False
 
     End Sub
 
