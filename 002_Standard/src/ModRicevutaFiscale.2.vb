@@ -100,6 +100,9 @@ Partial Public Class ModRicevutaFiscale
 
         Exit Sub
 Errore:
+        If objConnection.State = ConnectionState.Open Then
+            objConnection.Close()
+        End If
 
         MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & _
                   Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.", vbCritical + vbOKOnly) ' Output the error number in a friendly string format.
@@ -191,6 +194,9 @@ Errore:
         End If
         Exit Sub
 Errore:
+        If objConnection.State = ConnectionState.Open Then
+            objConnection.Close()
+        End If
 
         MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & _
                   Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.", vbCritical + vbOKOnly) ' Output the error number in a friendly string format.
