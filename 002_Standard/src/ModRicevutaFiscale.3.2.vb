@@ -49,6 +49,7 @@ Partial Public Class ModRicevutaFiscale
         comando = New OleDbCommand()
         ' The connection may be left open or closed by other code, so it is opened only when
         ' closed.
+        Try
         If objConnection.State = ConnectionState.Closed Then
             objConnection.Open()
         End If
@@ -264,12 +265,12 @@ Partial Public Class ModRicevutaFiscale
             secondo = Me.DataGridView1.Rows(iii).Cells(7).Value
             desc1 = Me.DataGridView1.Rows(iii).Cells(2).Value
 
-            additional = additional.Replace("'", "'")
+            additional = If(additional, String.Empty).Replace("'", "'")
 
             ' Cell 6 is a percentage turned into a fraction, e.g. 22 becomes 0.22; CStr formats it
             ' with the current culture, so an Italian system stores "0,22".
             DifferenzaPercentuale = Me.DataGridView1.Rows(iii).Cells(6).Value / 100
-            descriz = descriz.Replace("'", "'")
+            descriz = If(descriz, String.Empty).Replace("'", "'")
 
             ' Parameters are matched to these nine columns by position only, so the Add calls
             ' below must stay in this order.
@@ -366,6 +367,17 @@ Partial Public Class ModRicevutaFiscale
         If objConnection.State = ConnectionState.Open Then
             objConnection.Close()
         End If
+        Finally
+            ChiudiReader(readerIDRIC)
+            ChiudiReader(readerconta)
+            ChiudiReader(reader)
+            ChiudiReader(risultato3)
+            ChiudiReader(risultato)
+            ChiudiReader(readerconta2)
+            If objConnection.State = ConnectionState.Open Then
+                objConnection.Close()
+            End If
+        End Try
 
         If Err.Number <> 0 Then
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & Chr(13) & Chr(10) & "Contattare il Fornitore del Software per segnalare l'errore.")
@@ -387,9 +399,15 @@ Partial Public Class ModRicevutaFiscale
         End If
     End Sub
 
+    Private Sub ChiudiReader(ByVal r As OleDbDataReader)
+        If r IsNot Nothing AndAlso Not r.IsClosed Then
+            r.Close()
+        End If
+    End Sub
+
     Private Sub TextBox15_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBox15.MouseClick
-        If TextBox12.Text = "0,00" Then
-            TextBox12.Text = ""
+        If TextBox15.Text = "0,00" Then
+            TextBox15.Text = ""
         End If
 
     End Sub
@@ -401,8 +419,8 @@ Partial Public Class ModRicevutaFiscale
     End Sub
 
     Private Sub TextBox16_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBox16.MouseClick
-        If TextBox12.Text = "0,00" Then
-            TextBox12.Text = ""
+        If TextBox16.Text = "0,00" Then
+            TextBox16.Text = ""
         End If
 
     End Sub
@@ -414,8 +432,8 @@ Partial Public Class ModRicevutaFiscale
     End Sub
 
     Private Sub TextBox17_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
-        If TextBox12.Text = "0,00" Then
-            TextBox12.Text = ""
+        If TextBox17.Text = "0,00" Then
+            TextBox17.Text = ""
         End If
 
     End Sub
