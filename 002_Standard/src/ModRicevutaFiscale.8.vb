@@ -181,6 +181,7 @@ Partial Public Class ModRicevutaFiscale
         TextBox8.Text = reader(7).ToString
         TextBox9.Text = reader(8).ToString
         TextBox22.Text = reader(10).ToString
+        controlloradiobutton()
         ' This is set after the text boxes because changing TextBox20 or TextBox19 runs
         ' controlloradiobutton, which forces a radio button; doing it last keeps the saved value.
         ' Any value other than "R", including an empty field, selects RadioButton2.
@@ -194,6 +195,9 @@ Partial Public Class ModRicevutaFiscale
 ' The success path also falls into this label. Err.Number is 0 then, and the sub just exits.
 Errore:
         If Err.Number <> 0 Then
+            If reader2 IsNot Nothing AndAlso Not reader2.IsClosed Then reader2.Close()
+            If reader IsNot Nothing AndAlso Not reader.IsClosed Then reader.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim percorsoapplicazione As String = Application.StartupPath & "\Error.log"
             IO.File.AppendAllText(percorsoapplicazione, DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & CStr(DateTime.Now.Hour) & ":" & CStr(DateTime.Now.Minute) & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
