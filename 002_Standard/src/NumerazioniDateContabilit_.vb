@@ -13,6 +13,7 @@ Public Class NumerazioniDateContabilità
     Dim Documento As String = ""
     Dim ClienteDocumento As String = ""
     Dim MeseM As String = ""
+    Dim AnnoM As String = ""
     Dim GiornoM As String = ""
     Dim NumeroM As String = ""
     Dim NumerazioneM As String = ""
@@ -70,6 +71,7 @@ Public Class NumerazioniDateContabilità
     Private Sub RadioButton1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton1.CheckedChanged
         If RadioButton1.Checked = True Then
             Documento = "Fatture"
+            IDM = 0
             ClienteDocumento = "ClienteFattura"
             ricerca()
         End If
@@ -77,6 +79,7 @@ Public Class NumerazioniDateContabilità
     Private Sub RadioButton2_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton2.CheckedChanged
         If RadioButton2.Checked = True Then
             Documento = "DDT"
+            IDM = 0
             ClienteDocumento = "ClienteDDT"
             ricerca()
         End If
@@ -84,6 +87,7 @@ Public Class NumerazioniDateContabilità
     Private Sub RadioButton3_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton3.CheckedChanged
         If RadioButton3.Checked = True Then
             Documento = "RicevuteFiscali"
+            IDM = 0
             ClienteDocumento = "ClienteRicevutaFiscale"
             ricerca()
         End If
@@ -216,6 +220,7 @@ Public Class NumerazioniDateContabilità
         ' boxes get edited and the confirmation and log still need the old values.
         IDM = DataGridView4(0, DataGridView4.CurrentRow.Index).Value 'ID ANNO
         TextBox1.Text = DataGridView4(1, DataGridView4.CurrentRow.Index).Value 'ANNO
+        AnnoM = TextBox1.Text 'ANNO
         TextBox2.Text = DataGridView4(2, DataGridView4.CurrentRow.Index).Value 'MESE
         MeseM = TextBox2.Text 'MESE
         TextBox3.Text = DataGridView4(3, DataGridView4.CurrentRow.Index).Value 'GIORNO
@@ -233,7 +238,7 @@ Public Class NumerazioniDateContabilità
         If IDM <> 0 Then
             'Controllo Valori
             If controllovalori() = True Then
-                If MsgBox("Modificare " & Documento & " N°" & NumeroM & " " & NumerazioneM & " del " & GiornoM & "/" & MeseM & "/" & TextBox1.Text & " con i nuovi dati selezionati?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
+                If MsgBox("Modificare " & Documento & " N°" & NumeroM & " " & NumerazioneM & " del " & GiornoM & "/" & MeseM & "/" & AnnoM & " con i nuovi dati selezionati?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
 
 
                     ' The update runs before the log line, so a failed update leaves no log entry.
@@ -246,7 +251,7 @@ Public Class NumerazioniDateContabilità
                     ' literals.
                     OpUtente = OpUtente.Replace("'", "''")
                     Dim OpTesto As String
-                    OpTesto = "Modificati Dati Numerazione/Date Del documento " & Documento.Replace("'", "''") & " N°" & NumeroM.Replace("'", "''") & " " & NumerazioneM.Replace("'", "''") & " del " & GiornoM.Replace("'", "''") & "/" & MeseM.Replace("'", "''") & "/" & TextBox1.Text.Replace("'", "''")
+                    OpTesto = "Modificati Dati Numerazione/Date Del documento " & Documento.Replace("'", "''") & " N°" & NumeroM.Replace("'", "''") & " " & NumerazioneM.Replace("'", "''") & " del " & GiornoM.Replace("'", "''") & "/" & MeseM.Replace("'", "''") & "/" & AnnoM.Replace("'", "''")
                     ' The time is written without padding, for example 9:05 is stored as "9:5".
                     Dim cmd = New OleDbCommand("INSERT INTO Operazioni (Data,Ora,Testo,Utente) VALUES ('" & Now.Date & "','" & Now.Hour & ":" & Now.Minute & "','" & OpTesto & "','" & OpUtente & "');", objConnection)
                     Dim da As OleDbDataAdapter = cmd.ExecuteScalar()
@@ -411,8 +416,10 @@ Public Class NumerazioniDateContabilità
         dr6_1 = cmd6_1.ExecuteReader()
         dr6_1.Read()
         If dr6_1(0) > 0 Then
+            dr6_1.Close()
             Return True
         Else
+            dr6_1.Close()
             Return False
         End If
     End Function
