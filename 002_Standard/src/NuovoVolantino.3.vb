@@ -252,8 +252,9 @@ Partial Public Class NuovoVolantino
         If DataGridView1.Rows.Count > 0 Then
             If objConnection.State = ConnectionState.Closed Then objConnection.Open()
 
-            ' Any failure here is swallowed without a message; the close after the block still
-            ' runs.
+            ' Any failure here removes the partly filled entry and shows a message; the close
+            ' after the block still runs.
+            Dim nRighe As Integer = DataGridView2.Rows.Count
             Try
 
                 ' SELECT * makes every reader index depend on the column order of
@@ -294,6 +295,8 @@ Partial Public Class NuovoVolantino
                 DataGridView2.Item(24, DataGridView2.Rows.Count - 1).Value = objReader2(22)
                 objReader2.Close()
             Catch ex As Exception
+                If DataGridView2.Rows.Count > nRighe Then DataGridView2.Rows.RemoveAt(DataGridView2.Rows.Count - 1)
+                MsgBox(ex.Message)
 
             End Try
 
@@ -307,8 +310,9 @@ Partial Public Class NuovoVolantino
         If DataGridView1.Rows.Count > 0 Then
             If objConnection.State = ConnectionState.Closed Then objConnection.Open()
 
-            ' Any failure in the lookup or the reads is caught and ignored, and the connection is
-            ' still closed below.
+            ' Any failure in the lookup or the reads removes the partly filled entry and shows a
+            ' message, and the connection is still closed below.
+            Dim nRighe As Integer = DataGridView5.Rows.Count
             Try
                 Dim qString As Object = "SELECT * FROM OfferteVolantini WHERE ID=?"
                 Dim objCommand2 As Common.DbCommand = Comando(qString, CInt(DataGridView1.Item(0, DataGridView1.CurrentRow.Index).Value))
@@ -342,6 +346,8 @@ Partial Public Class NuovoVolantino
                 DataGridView5.Item(24, DataGridView5.Rows.Count - 1).Value = objReader2(22)
                 objReader2.Close()
             Catch ex As Exception
+                If DataGridView5.Rows.Count > nRighe Then DataGridView5.Rows.RemoveAt(DataGridView5.Rows.Count - 1)
+                MsgBox(ex.Message)
 
             End Try
 
@@ -399,27 +405,27 @@ Partial Public Class NuovoVolantino
     Private Sub VisulaizzaDettaglio()
         ' Column numbers here must match the layout written by Inserisci: TextBox20 to TextBox25
         ' read columns 11 to 16, and TextBox26 to TextBox31 read 17 to 22.
-        TextBox6.Text = DataGridView2.Item(4, DataGridView2.CurrentRow.Index).Value '1Img
-        TextBox7.Text = DataGridView2.Item(5, DataGridView2.CurrentRow.Index).Value '1CodBar
-        TextBox15.Text = DataGridView2.Item(6, DataGridView2.CurrentRow.Index).Value '2
-        TextBox16.Text = DataGridView2.Item(7, DataGridView2.CurrentRow.Index).Value '3 Url
-        TextBox17.Text = DataGridView2.Item(8, DataGridView2.CurrentRow.Index).Value '4 Campo 1
-        TextBox18.Text = DataGridView2.Item(9, DataGridView2.CurrentRow.Index).Value '5 Campo 2
-        TextBox19.Text = DataGridView2.Item(10, DataGridView2.CurrentRow.Index).Value '6 
-        TextBox25.Text = DataGridView2.Item(16, DataGridView2.CurrentRow.Index).Value '7
-        TextBox24.Text = DataGridView2.Item(15, DataGridView2.CurrentRow.Index).Value '8
-        TextBox23.Text = DataGridView2.Item(14, DataGridView2.CurrentRow.Index).Value '9
-        TextBox22.Text = DataGridView2.Item(13, DataGridView2.CurrentRow.Index).Value '10
-        TextBox21.Text = DataGridView2.Item(12, DataGridView2.CurrentRow.Index).Value '11
-        TextBox20.Text = DataGridView2.Item(11, DataGridView2.CurrentRow.Index).Value '12
-        TextBox26.Text = DataGridView2.Item(17, DataGridView2.CurrentRow.Index).Value '13
-        TextBox31.Text = DataGridView2.Item(22, DataGridView2.CurrentRow.Index).Value '17
-        TextBox30.Text = DataGridView2.Item(21, DataGridView2.CurrentRow.Index).Value '16
-        TextBox29.Text = DataGridView2.Item(20, DataGridView2.CurrentRow.Index).Value '15
-        TextBox28.Text = DataGridView2.Item(19, DataGridView2.CurrentRow.Index).Value '14
-        TextBox27.Text = DataGridView2.Item(18, DataGridView2.CurrentRow.Index).Value '14bis
-        TextBox87.Text = DataGridView2.Item(24, DataGridView2.CurrentRow.Index).Value '20
-        TextBox76.Text = DataGridView2.Item(23, DataGridView2.CurrentRow.Index).Value '19
+        TextBox6.Text = Convert.ToString(DataGridView2.Item(4, DataGridView2.CurrentRow.Index).Value) '1Img
+        TextBox7.Text = Convert.ToString(DataGridView2.Item(5, DataGridView2.CurrentRow.Index).Value) '1CodBar
+        TextBox15.Text = Convert.ToString(DataGridView2.Item(6, DataGridView2.CurrentRow.Index).Value) '2
+        TextBox16.Text = Convert.ToString(DataGridView2.Item(7, DataGridView2.CurrentRow.Index).Value) '3 Url
+        TextBox17.Text = Convert.ToString(DataGridView2.Item(8, DataGridView2.CurrentRow.Index).Value) '4 Campo 1
+        TextBox18.Text = Convert.ToString(DataGridView2.Item(9, DataGridView2.CurrentRow.Index).Value) '5 Campo 2
+        TextBox19.Text = Convert.ToString(DataGridView2.Item(10, DataGridView2.CurrentRow.Index).Value) '6 
+        TextBox25.Text = Convert.ToString(DataGridView2.Item(16, DataGridView2.CurrentRow.Index).Value) '7
+        TextBox24.Text = Convert.ToString(DataGridView2.Item(15, DataGridView2.CurrentRow.Index).Value) '8
+        TextBox23.Text = Convert.ToString(DataGridView2.Item(14, DataGridView2.CurrentRow.Index).Value) '9
+        TextBox22.Text = Convert.ToString(DataGridView2.Item(13, DataGridView2.CurrentRow.Index).Value) '10
+        TextBox21.Text = Convert.ToString(DataGridView2.Item(12, DataGridView2.CurrentRow.Index).Value) '11
+        TextBox20.Text = Convert.ToString(DataGridView2.Item(11, DataGridView2.CurrentRow.Index).Value) '12
+        TextBox26.Text = Convert.ToString(DataGridView2.Item(17, DataGridView2.CurrentRow.Index).Value) '13
+        TextBox31.Text = Convert.ToString(DataGridView2.Item(22, DataGridView2.CurrentRow.Index).Value) '17
+        TextBox30.Text = Convert.ToString(DataGridView2.Item(21, DataGridView2.CurrentRow.Index).Value) '16
+        TextBox29.Text = Convert.ToString(DataGridView2.Item(20, DataGridView2.CurrentRow.Index).Value) '15
+        TextBox28.Text = Convert.ToString(DataGridView2.Item(19, DataGridView2.CurrentRow.Index).Value) '14
+        TextBox27.Text = Convert.ToString(DataGridView2.Item(18, DataGridView2.CurrentRow.Index).Value) '14bis
+        TextBox87.Text = Convert.ToString(DataGridView2.Item(24, DataGridView2.CurrentRow.Index).Value) '20
+        TextBox76.Text = Convert.ToString(DataGridView2.Item(23, DataGridView2.CurrentRow.Index).Value) '19
         Try
             ' TextBox76 holds grid column 23 (reader column 21); if it cannot be loaded, the
             ' placeholder picture is used.
@@ -443,7 +449,7 @@ Partial Public Class NuovoVolantino
 
         DataGridView2.Rows.RemoveAt(DataGridView2.CurrentRow.Index)
 
-        If DataGridView2.CurrentRow IsNot Nothing AndAlso DataGridView2.CurrentRow.Index <> DataGridView2.Rows.Count - 1 Then
+        If DataGridView2.CurrentRow IsNot Nothing Then
             Dim n As Integer = (DataGridView2.Rows.Count - 1) - DataGridView2.CurrentRow.Index
             For i As Integer = 0 To DataGridView2.Rows.Count - 1
                 DataGridView2.Item(1, i).Value = i + 1
@@ -457,7 +463,7 @@ Partial Public Class NuovoVolantino
 
         DataGridView5.Rows.RemoveAt(DataGridView5.CurrentRow.Index)
 
-        If DataGridView5.CurrentRow IsNot Nothing AndAlso DataGridView5.CurrentRow.Index <> DataGridView5.Rows.Count - 1 Then
+        If DataGridView5.CurrentRow IsNot Nothing Then
             Dim n As Integer = (DataGridView5.Rows.Count - 1) - DataGridView5.CurrentRow.Index
             For i As Integer = 0 To DataGridView5.Rows.Count - 1
                 DataGridView5.Item(1, i).Value = i + 1
