@@ -29,9 +29,10 @@ Partial Public Class NuovoVolantino
 
         Prtc = TextBox2.Text
 
-        ' The connection is closed again only at the end, after all inserts. An exception before
-        ' that point leaves it open.
+        ' The connection is closed again at the end, after all inserts, or when an exception
+        ' stops them.
         If objConnection.State = ConnectionState.Closed Then objConnection.Open()
+        Try
 ' Tries one protocol per pass and stops at the first one with no VolantiniTot row. If 105 and 106
 ' are taken, the flyer is saved as 107.
 FNDNP:  myStr = "SELECT count(*) FROM VolantiniTot WHERE Protocollo=?"
@@ -133,7 +134,9 @@ FNDNP:  myStr = "SELECT count(*) FROM VolantiniTot WHERE Protocollo=?"
 
         Next
 
-        If objConnection.State = ConnectionState.Open Then objConnection.Close()
+        Finally
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
+        End Try
         MsgBox("Volantino Salvato", vbInformation)
 
     End Sub
@@ -255,7 +258,7 @@ FNDNP:  myStr = "SELECT count(*) FROM VolantiniTot WHERE Protocollo=?"
         myCommand = Comando(str)
         myDataReader = myCommand.ExecuteReader
 
-        myDataReader.Read()
+        Dim HasRow As Boolean = myDataReader.Read()
         Path = ""
         Try
             ' If the logo column cannot be read, Path stays empty, so File.Exists is false and no
@@ -266,7 +269,9 @@ FNDNP:  myStr = "SELECT count(*) FROM VolantiniTot WHERE Protocollo=?"
         End Try
 
         If File.Exists(Path) Then
-            e.Graphics.DrawImage(Bitmap.FromFile(Path), 40, 10, 200, 100)
+            Using logo As Image = Bitmap.FromFile(Path)
+                e.Graphics.DrawImage(logo, 40, 10, 200, 100)
+            End Using
             NOME = myDataReader.Item(1).ToString
             e.Graphics.DrawString(NOME, pref7, Brushes.Blue, 250, 30)
             ' Centres the text on x = 450, assuming about 18 units per character. The first 10
@@ -274,7 +279,7 @@ FNDNP:  myStr = "SELECT count(*) FROM VolantiniTot WHERE Protocollo=?"
             ' 450 - 16.5 * 18 = 153.
             e.Graphics.DrawString("Offerta valida fino al " & DateTimePicker9.Value.Date.ToString.Substring(0, 10), pref7, Brushes.Red, 450 - (("Offerta valida fino al " & DateTimePicker9.Value.Date.ToString.Substring(0, 10)).Length / 2) * 18, 130)
         Else
-            NOME = myDataReader.Item(1).ToString
+            NOME = If(HasRow, myDataReader.Item(1).ToString, "")
             e.Graphics.DrawString(NOME, pref7, Brushes.Blue, 250, 30)
             e.Graphics.DrawString("Offerta valida fino al " & DateTimePicker9.Value.Date.ToString.Substring(0, 10), pref7, Brushes.Red, 450 - (("Offerta valida fino al " & DateTimePicker9.Value.Date.ToString.Substring(0, 10)).Length / 2) * 18, 130)
         End If
@@ -437,6 +442,14 @@ FNDNP:  myStr = "SELECT count(*) FROM VolantiniTot WHERE Protocollo=?"
             e.HasMorePages = True
             NumPagParziale = NumPagParziale + 1
         End If
+        pref.Dispose()
+        pref1.Dispose()
+        pref2.Dispose()
+        pref3.Dispose()
+        pref4.Dispose()
+        pref5.Dispose()
+        pref6.Dispose()
+        pref7.Dispose()
 
     End Sub
 
