@@ -50,7 +50,7 @@ Partial Public Class NuovoVolantino
 
         myCommand = Comando(SelecStringa)
         Dim myReader As Common.DbDataReader = myCommand.ExecuteReader
-        myReader.Read()
+        Dim HasRow As Boolean = myReader.Read()
 
 
         pippo = ""
@@ -69,7 +69,9 @@ Partial Public Class NuovoVolantino
 
         If System.IO.File.Exists(pippo) Then
 
-            e.Graphics.DrawImage(System.Drawing.Image.FromFile(pippo), 40, 10, 200, 100)
+            Using logo As System.Drawing.Image = System.Drawing.Image.FromFile(pippo)
+                e.Graphics.DrawImage(logo, 40, 10, 200, 100)
+            End Using
 
             Dim testo As String
 
@@ -87,7 +89,7 @@ Partial Public Class NuovoVolantino
 
             Dim testo As String
 
-            testo = myReader.Item(1).ToString
+            testo = If(HasRow, myReader.Item(1).ToString, "")
 
             e.Graphics.DrawString(testo, fontstruzione5b, System.Drawing.Brushes.Blue, 600 - testo.Length / 2 * 18, 20)
             Dim TestoOffer As String = "Offerta valida fino al " & Me.DateTimePicker9.Value.Date.ToString.Substring(0, 10)
@@ -261,6 +263,17 @@ Partial Public Class NuovoVolantino
         End If
 
 
+        fontstruzione0.Dispose()
+        fontstruzione.Dispose()
+        fontstruzione2.Dispose()
+        fontstruzione2b.Dispose()
+        fontstruzione3.Dispose()
+        fontstruzione4.Dispose()
+        fontstruzione5.Dispose()
+        fontstruzione5b.Dispose()
+        fontstruzione6b.Dispose()
+        fontstruzione6bplus.Dispose()
+
     End Sub
 
     Private Sub PrintDocument3_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument3.PrintPage
@@ -298,7 +311,7 @@ Partial Public Class NuovoVolantino
 
         myCommand = Comando(SelecStringa)
         Dim myReader As Common.DbDataReader = myCommand.ExecuteReader
-        myReader.Read()
+        Dim HasRow As Boolean = myReader.Read()
 
 
         pippo = ""
@@ -315,7 +328,9 @@ Partial Public Class NuovoVolantino
 
         If System.IO.File.Exists(pippo) Then
 
-            e.Graphics.DrawImage(System.Drawing.Image.FromFile(pippo), 40, 10, 200, 100)
+            Using logo As System.Drawing.Image = System.Drawing.Image.FromFile(pippo)
+                e.Graphics.DrawImage(logo, 40, 10, 200, 100)
+            End Using
 
             Dim testo As String
 
@@ -329,7 +344,7 @@ Partial Public Class NuovoVolantino
 
             Dim testo As String
 
-            testo = myReader.Item(1).ToString
+            testo = If(HasRow, myReader.Item(1).ToString, "")
 
             e.Graphics.DrawString(testo, fontstruzione5b, System.Drawing.Brushes.Blue, 250, 30)
 
@@ -485,10 +500,10 @@ Partial Public Class NuovoVolantino
 
                         ' Titles over 19 characters drop from 24pt to 12pt to fit the 400-wide
                         ' column.
-                        If DataGridView7.Item(4, riga).Value.ToString.Length > 19 Then
-                            e.Graphics.DrawString(DataGridView7.Item(4, riga).Value, fontstruzione6b, System.Drawing.Brushes.Blue, 10, (130 + 120 * n - 30))
-                        ElseIf DataGridView7.Item(4, riga).Value.ToString.Length > 25 Then
+                        If DataGridView7.Item(4, riga).Value.ToString.Length > 25 Then
                             e.Graphics.DrawString(DataGridView7.Item(4, riga).Value, fontstruzione6bplus, System.Drawing.Brushes.Blue, 10, (130 + 120 * n - 30))
+                        ElseIf DataGridView7.Item(4, riga).Value.ToString.Length > 19 Then
+                            e.Graphics.DrawString(DataGridView7.Item(4, riga).Value, fontstruzione6b, System.Drawing.Brushes.Blue, 10, (130 + 120 * n - 30))
 
 
                         Else
@@ -496,10 +511,10 @@ Partial Public Class NuovoVolantino
 
                         End If
                     Else
-                        If DataGridView7.Item(4, riga).Value.ToString.Length > 19 Then
-                            e.Graphics.DrawString(DataGridView7.Item(4, riga).Value, fontstruzione6b, System.Drawing.Brushes.Blue, 410, (130 + 120 * n - 30 - 120))
-                        ElseIf DataGridView7.Item(4, riga).Value.ToString.Length > 25 Then
+                        If DataGridView7.Item(4, riga).Value.ToString.Length > 25 Then
                             e.Graphics.DrawString(DataGridView7.Item(4, riga).Value, fontstruzione6bplus, System.Drawing.Brushes.Blue, 410, (130 + 120 * n - 30 - 120))
+                        ElseIf DataGridView7.Item(4, riga).Value.ToString.Length > 19 Then
+                            e.Graphics.DrawString(DataGridView7.Item(4, riga).Value, fontstruzione6b, System.Drawing.Brushes.Blue, 410, (130 + 120 * n - 30 - 120))
 
 
                         Else
@@ -578,6 +593,15 @@ Partial Public Class NuovoVolantino
             e.HasMorePages = True
             NumPagParziale = NumPagParziale + 1
         End If
+        fontstruzione0.Dispose()
+        fontstruzione.Dispose()
+        fontstruzione2.Dispose()
+        fontstruzione2b.Dispose()
+        fontstruzione3.Dispose()
+        fontstruzione5.Dispose()
+        fontstruzione5b.Dispose()
+        fontstruzione6b.Dispose()
+        fontstruzione6bplus.Dispose()
 
 
     End Sub
