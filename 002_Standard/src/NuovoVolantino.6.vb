@@ -219,7 +219,7 @@ Partial Public Class NuovoVolantino
         sqlstring = "Select * FROM DatiFatture"
         Dim comando As Common.DbCommand = Me.Comando(sqlstring)
         Dim reader As Common.DbDataReader = comando.ExecuteReader()
-        reader.Read()
+        Dim HasRow As Boolean = reader.Read()
 
         logoazienda = ""
         ' If the read fails, the path stays empty, File.Exists returns false and the page prints
@@ -231,7 +231,9 @@ Partial Public Class NuovoVolantino
         End Try
         Dim ANameText As String
         If System.IO.File.Exists(logoazienda) Then
-            e.Graphics.DrawImage(Image.FromFile(logoazienda), 40, 10, 200, 100)
+            Using logo As Image = Image.FromFile(logoazienda)
+                e.Graphics.DrawImage(logo, 40, 10, 200, 100)
+            End Using
             ANameText = reader.Item(1).ToString
             ' This centres the text roughly on x = 600 by assuming about 18 units per character at
             ' 24pt. For example, a 10-character name starts at 600 - 90 = 510.
@@ -240,7 +242,7 @@ Partial Public Class NuovoVolantino
             ' a dd/MM/yyyy-style date before the time part.
             e.Graphics.DrawString("Offerta valida fino al " & DateTimePicker9.Value.Date.ToString.Substring(0, 10), f, Brushes.Red, 600 - ("Offerta valida fino al " & DateTimePicker9.Value.Date.ToString.Substring(0, 10)).Length / 2 * 18, 60)
         Else
-            ANameText = reader.Item(1).ToString
+            ANameText = If(HasRow, reader.Item(1).ToString, "")
             e.Graphics.DrawString(ANameText, f, Brushes.Blue, 600 - (ANameText.Length / 2) * 18, 20)
             e.Graphics.DrawString("Offerta valida fino al " & DateTimePicker9.Value.Date.ToString.Substring(0, 10), f, Brushes.Red, 600 - ("Offerta valida fino al " & DateTimePicker9.Value.Date.ToString.Substring(0, 10)).Length / 2 * 18, 60)
         End If
@@ -327,6 +329,14 @@ Partial Public Class NuovoVolantino
             e.HasMorePages = True
             NumPagParziale = NumPagParziale + 1
         End If
+        font.Dispose()
+        fontINTESTAZIONE12.Dispose()
+        fontINTESTAZIONE10.Dispose()
+        fontINTESTAZIONE11.Dispose()
+        fontINTESTAZIONE.Dispose()
+        fontDESCRIZIONE.Dispose()
+        fontSERIE.Dispose()
+        f.Dispose()
     End Sub
 
 
