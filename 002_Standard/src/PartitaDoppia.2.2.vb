@@ -62,8 +62,8 @@ Partial Class PartitaDoppia
         ' ComboBox6_SelectedIndexChanged and ComboBox7_SelectedIndexChanged only sync from the
         ' description combos to the ID combos.
         Me.ComboBox1.SelectedItem = Me.DataGridView1.Item(5, DataGridView1.CurrentRow.Index).Value
-        Me.ComboBox8.SelectedItem = Me.DataGridView1.Item(6, DataGridView1.CurrentRow.Index).Value
-        Me.ComboBox9.SelectedItem = Me.DataGridView1.Item(7, DataGridView1.CurrentRow.Index).Value
+        Me.ComboBox8.SelectedIndex = Me.ComboBox8.FindStringExact(CStr(Me.DataGridView1.Item(6, DataGridView1.CurrentRow.Index).Value))
+        Me.ComboBox9.SelectedIndex = Me.ComboBox9.FindStringExact(CStr(Me.DataGridView1.Item(7, DataGridView1.CurrentRow.Index).Value))
 
     End Sub
 
@@ -146,7 +146,7 @@ Partial Class PartitaDoppia
         If objConnection.State = ConnectionState.Open Then
             objConnection.Close()
         End If
-        ComboBox2.SelectedIndex = ComboBox2.SelectionStart
+        If ComboBox2.Items.Count > 0 Then ComboBox2.SelectedIndex = 0
 
     End Sub
     ''' <summary>
@@ -460,6 +460,8 @@ Partial Class PartitaDoppia
                 DataGridView1.Item(3, A).Value = oRead1.Item(3).ToString
                 DataGridView1.Item(4, A).Value = oRead1.Item(4).ToString
                 DataGridView1.Item(5, A).Value = oRead1.Item(5).ToString
+                DataGridView1.Item(6, A).Value = oRead1.Item(6).ToString
+                DataGridView1.Item(7, A).Value = oRead1.Item(7).ToString
 
                 DataGridView4.Rows.Add(1)
                 DataGridView4.Item(0, A).Value = oRead1.Item(0).ToString
@@ -508,7 +510,7 @@ Partial Class PartitaDoppia
                 ' Column 7 is filled the same way, from SottoRagContiPD.
                 strQuery2 = "SELECT count(*) FROM SottoRagContiPD WHERE ID=?"
                 oCmd5 = New System.Data.OleDb.OleDbCommand(strQuery2, objConnection)
-                oCmd5.Parameters.AddWithValue("@ID", oRead1.Item(6))
+                oCmd5.Parameters.AddWithValue("@ID", oRead1.Item(7))
                 oRead4 = oCmd5.ExecuteReader
                 oRead4.Read()
                 Ultimo2 = oRead4.Item(0)
@@ -518,7 +520,7 @@ Partial Class PartitaDoppia
                     strQuery2 = "SELECT Descrizione FROM SottoRagContiPD WHERE ID=?"
                     Dim oCmd6 As System.Data.OleDb.OleDbCommand
                     oCmd6 = New System.Data.OleDb.OleDbCommand(strQuery2, objConnection)
-                    oCmd6.Parameters.AddWithValue("@ID", oRead1.Item(6))
+                    oCmd6.Parameters.AddWithValue("@ID", oRead1.Item(7))
                     oRead7 = oCmd6.ExecuteReader
                     oRead7.Read()
                     DataGridView4.Item(7, A).Value = oRead7.Item(0).ToString
