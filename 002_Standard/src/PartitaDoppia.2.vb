@@ -15,6 +15,7 @@ Partial Public Class PartitaDoppia
     ''' </summary>
     Private Sub AggiornaSituazionecontabile()
         If objConnection.State = ConnectionState.Closed Then objConnection.Open()
+        Try
 
         Dim rwDati As OleDbDataReader
         Dim rwDatiA As OleDbDataReader
@@ -27,6 +28,7 @@ Partial Public Class PartitaDoppia
         Dim strSQLD As String = "DELETE FROM PartitaDoppia WHERE IDProvenienza<>0"
         Dim cmdDeleteD As New OleDbCommand(strSQLD, objConnection)
         rwDatiD = cmdDeleteD.ExecuteReader
+        rwDatiD.Close()
 
         Dim cmdCount As OleDbCommand
         Dim rwCount As OleDbDataReader
@@ -73,9 +75,17 @@ Partial Public Class PartitaDoppia
                 rwDatiA = cmdDatiA.ExecuteReader()
                 rwDatiA.Read()
 
-                ' An account matches on VAT number or on tax code. Quotes are doubled so an
-                ' apostrophe in the value does not end the SQL literal.
-                strSQL = "SELECT count(*) FROM ContiPD WHERE (Piva='" & rwDatiA(0).ToString.Replace("'", "''") & "' AND Piva<>"") OR (CF='" & rwDatiA(1).ToString.Replace("'", "''") & "' AND FC<>"")"
+                ' The account description is the company name when present. Otherwise it is
+                ' surname, a space, then first name.
+                strNomeCompleto = ""
+                If rwDatiA(2).ToString <> "" Then
+                    strNomeCompleto = rwDatiA(2).ToString.Replace("'", "''")
+                Else
+                    strNomeCompleto = rwDatiA(3).ToString.Replace("'", "''") & " " & rwDatiA(4).ToString.Replace("'", "''")
+                End If
+                ' An account matches on VAT number or on tax code, or, with neither, on the description.
+                ' Quotes are doubled so an apostrophe in the value does not end the SQL literal.
+                strSQL = "SELECT count(*) FROM ContiPD WHERE (Piva='" & rwDatiA(0).ToString.Replace("'", "''") & "' AND Piva<>'') OR (CODFISC='" & rwDatiA(1).ToString.Replace("'", "''") & "' AND CODFISC<>'') OR (Piva='" & rwDatiA(0).ToString.Replace("'", "''") & "' AND CODFISC='" & rwDatiA(1).ToString.Replace("'", "''") & "' AND Descrizione='" & strNomeCompleto & "')"
 
                 cmdDatiB = New OleDbCommand(strSQL, objConnection)
                 rwDatiB = cmdDatiB.ExecuteReader()
@@ -85,28 +95,20 @@ Partial Public Class PartitaDoppia
                 nContoPD = 0
                 ' When several accounts match, the first ID returned is used.
                 If nTotArt > 0 Then
-                    strSQL = "SELECT ID FROM ContiPD WHERE (Piva='" & rwDatiA(0).ToString.Replace("'", "''") & "' AND Piva<>"") OR (CF='" & rwDatiA(1).ToString.Replace("'", "''") & "' AND FC<>"")"
+                    strSQL = "SELECT ID FROM ContiPD WHERE (Piva='" & rwDatiA(0).ToString.Replace("'", "''") & "' AND Piva<>'') OR (CODFISC='" & rwDatiA(1).ToString.Replace("'", "''") & "' AND CODFISC<>'') OR (Piva='" & rwDatiA(0).ToString.Replace("'", "''") & "' AND CODFISC='" & rwDatiA(1).ToString.Replace("'", "''") & "' AND Descrizione='" & strNomeCompleto & "')"
                     cmdDatiD = New OleDbCommand(strSQL, objConnection)
                     rwDatiE = cmdDatiD.ExecuteReader()
                     rwDatiE.Read()
                     nContoPD = rwDatiE(0)
                     rwDatiE.Close()
                 Else
-                    ' The account description is the company name when present. Otherwise it is
-                    ' surname, a space, then first name.
-                    strNomeCompleto = ""
-                    If rwDatiA(2) <> "" Then
-                        strNomeCompleto = rwDatiA(2).ToString.Replace("'", "''")
-                    Else
-                        strNomeCompleto = rwDatiA(3).ToString.Replace("'", "''") & " " & rwDatiA(4).ToString.Replace("'", "''")
-                    End If
                     ' A new account gets an empty IBAN, type 'Cliente' and zero for both grouping
                     ' IDs. Its ID is then read back with the same match criteria.
                     strSQL = "INSERT INTO ContiPD (Descrizione,Piva,CODFISC,IBAN,TIPOLOGIA,IDRag,IDSRag) VALUES ('" & strNomeCompleto & "','" & rwDatiA(0).ToString.Replace("'", "''") & "','" & rwDatiA(1).ToString.Replace("'", "''") & "','','Cliente',0,0)"
                     cmdDatiD = New OleDbCommand(strSQL, objConnection)
                     rwDatiE = cmdDatiD.ExecuteScalar()
 
-                    strSQL = "SELECT ID FROM ContiPD WHERE (Piva='" & rwDatiA(0).ToString.Replace("'", "''") & "' AND Piva<>"") OR (CF='" & rwDatiA(1).ToString.Replace("'", "''") & "' AND FC<>"")"
+                    strSQL = "SELECT ID FROM ContiPD WHERE (Piva='" & rwDatiA(0).ToString.Replace("'", "''") & "' AND Piva<>'') OR (CODFISC='" & rwDatiA(1).ToString.Replace("'", "''") & "' AND CODFISC<>'') OR (Piva='" & rwDatiA(0).ToString.Replace("'", "''") & "' AND CODFISC='" & rwDatiA(1).ToString.Replace("'", "''") & "' AND Descrizione='" & strNomeCompleto & "')"
                     cmdDatiC = New OleDbCommand(strSQL, objConnection)
                     rwDatiC = cmdDatiC.ExecuteReader()
                     rwDatiC.Read()
@@ -176,7 +178,13 @@ Partial Public Class PartitaDoppia
                 rwDatiA = cmdDatiA.ExecuteReader()
                 rwDatiA.Read()
 
-                strSQL = "SELECT count(*) FROM ContiPD WHERE (Piva='" & rwDatiA(0).ToString.Replace("'", "''") & "' AND Piva<>"") OR (CF='" & rwDatiA(1).ToString.Replace("'", "''") & "' AND FC<>"")"
+                strNomeCompleto = ""
+                If rwDatiA(2).ToString <> "" Then
+                    strNomeCompleto = rwDatiA(2).ToString.Replace("'", "''")
+                Else
+                    strNomeCompleto = rwDatiA(3).ToString.Replace("'", "''") & " " & rwDatiA(4).ToString.Replace("'", "''")
+                End If
+                strSQL = "SELECT count(*) FROM ContiPD WHERE (Piva='" & rwDatiA(0).ToString.Replace("'", "''") & "' AND Piva<>'') OR (CODFISC='" & rwDatiA(1).ToString.Replace("'", "''") & "' AND CODFISC<>'') OR (Piva='" & rwDatiA(0).ToString.Replace("'", "''") & "' AND CODFISC='" & rwDatiA(1).ToString.Replace("'", "''") & "' AND Descrizione='" & strNomeCompleto & "')"
                 cmdDatiB = New OleDbCommand(strSQL, objConnection)
                 rwDatiB = cmdDatiB.ExecuteReader()
                 rwDatiB.Read()
@@ -184,24 +192,18 @@ Partial Public Class PartitaDoppia
                 rwDatiB.Close()
                 nContoPD = 0
                 If nTotArt > 0 Then
-                    strSQL = "SELECT ID FROM ContiPD WHERE (Piva='" & rwDatiA(0).ToString.Replace("'", "''") & "' AND Piva<>"") OR (CF='" & rwDatiA(1).ToString.Replace("'", "''") & "' AND FC<>"")"
+                    strSQL = "SELECT ID FROM ContiPD WHERE (Piva='" & rwDatiA(0).ToString.Replace("'", "''") & "' AND Piva<>'') OR (CODFISC='" & rwDatiA(1).ToString.Replace("'", "''") & "' AND CODFISC<>'') OR (Piva='" & rwDatiA(0).ToString.Replace("'", "''") & "' AND CODFISC='" & rwDatiA(1).ToString.Replace("'", "''") & "' AND Descrizione='" & strNomeCompleto & "')"
                     cmdDatiD = New OleDbCommand(strSQL, objConnection)
                     rwDatiE = cmdDatiD.ExecuteReader()
                     rwDatiE.Read()
                     nContoPD = rwDatiE(0)
                     rwDatiE.Close()
                 Else
-                    strNomeCompleto = ""
-                    If rwDatiA(2) <> "" Then
-                        strNomeCompleto = rwDatiA(2).ToString.Replace("'", "''")
-                    Else
-                        strNomeCompleto = rwDatiA(3).ToString.Replace("'", "''") & " " & rwDatiA(4).ToString.Replace("'", "''")
-                    End If
                     strSQL = "INSERT INTO ContiPD (Descrizione,Piva,CODFISC,IBAN,TIPOLOGIA,IDRag,IDSRag) VALUES ('" & strNomeCompleto & "','" & rwDatiA(0).ToString.Replace("'", "''") & "','" & rwDatiA(1).ToString.Replace("'", "''") & "','','Cliente',0,0)"
                     cmdDatiD = New OleDbCommand(strSQL, objConnection)
                     rwDatiE = cmdDatiD.ExecuteScalar()
 
-                    strSQL = "SELECT ID FROM ContiPD WHERE (Piva='" & rwDatiA(0).ToString.Replace("'", "''") & "' AND Piva<>"") OR (CF='" & rwDatiA(1).ToString.Replace("'", "''") & "' AND FC<>"")"
+                    strSQL = "SELECT ID FROM ContiPD WHERE (Piva='" & rwDatiA(0).ToString.Replace("'", "''") & "' AND Piva<>'') OR (CODFISC='" & rwDatiA(1).ToString.Replace("'", "''") & "' AND CODFISC<>'') OR (Piva='" & rwDatiA(0).ToString.Replace("'", "''") & "' AND CODFISC='" & rwDatiA(1).ToString.Replace("'", "''") & "' AND Descrizione='" & strNomeCompleto & "')"
                     cmdDatiC = New OleDbCommand(strSQL, objConnection)
                     rwDatiC = cmdDatiC.ExecuteReader()
                     rwDatiC.Read()
@@ -268,7 +270,13 @@ Partial Public Class PartitaDoppia
                 rwDatiA = cmdDatiA.ExecuteReader()
                 rwDatiA.Read()
 
-                strSQL = "SELECT count(*) FROM ContiPD WHERE (Piva='" & rwDatiA(0).ToString.Replace("'", "''") & "' AND Piva<>"") OR (CF='" & rwDatiA(1).ToString.Replace("'", "''") & "' AND FC<>"")"
+                strNomeCompleto = ""
+                If rwDatiA(2).ToString <> "" Then
+                    strNomeCompleto = rwDatiA(2).ToString.Replace("'", "''")
+                Else
+                    strNomeCompleto = rwDatiA(3).ToString.Replace("'", "''") & " " & rwDatiA(4).ToString.Replace("'", "''")
+                End If
+                strSQL = "SELECT count(*) FROM ContiPD WHERE (Piva='" & rwDatiA(0).ToString.Replace("'", "''") & "' AND Piva<>'') OR (CODFISC='" & rwDatiA(1).ToString.Replace("'", "''") & "' AND CODFISC<>'') OR (Piva='" & rwDatiA(0).ToString.Replace("'", "''") & "' AND CODFISC='" & rwDatiA(1).ToString.Replace("'", "''") & "' AND Descrizione='" & strNomeCompleto & "')"
 
                 cmdDatiB = New OleDbCommand(strSQL, objConnection)
                 rwDatiB = cmdDatiB.ExecuteReader()
@@ -277,7 +285,7 @@ Partial Public Class PartitaDoppia
                 rwDatiB.Close()
                 nContoPD = 0
                 If nTotArt > 0 Then
-                    strSQL = "SELECT ID FROM ContiPD WHERE (Piva='" & rwDatiA(0).ToString.Replace("'", "''") & "' AND Piva<>"") OR (CF='" & rwDatiA(1).ToString.Replace("'", "''") & "' AND FC<>"")"
+                    strSQL = "SELECT ID FROM ContiPD WHERE (Piva='" & rwDatiA(0).ToString.Replace("'", "''") & "' AND Piva<>'') OR (CODFISC='" & rwDatiA(1).ToString.Replace("'", "''") & "' AND CODFISC<>'') OR (Piva='" & rwDatiA(0).ToString.Replace("'", "''") & "' AND CODFISC='" & rwDatiA(1).ToString.Replace("'", "''") & "' AND Descrizione='" & strNomeCompleto & "')"
                     cmdDatiD = New OleDbCommand(strSQL, objConnection)
                     rwDatiE = cmdDatiD.ExecuteReader()
                     rwDatiE.Read()
@@ -286,17 +294,11 @@ Partial Public Class PartitaDoppia
                 Else
 
 
-                    strNomeCompleto = ""
-                    If rwDatiA(2) <> "" Then
-                        strNomeCompleto = rwDatiA(2).ToString.Replace("'", "''")
-                    Else
-                        strNomeCompleto = rwDatiA(3).ToString.Replace("'", "''") & " " & rwDatiA(4).ToString.Replace("'", "''")
-                    End If
                     strSQL = "INSERT INTO ContiPD (Descrizione,Piva,CODFISC,IBAN,TIPOLOGIA,IDRag,IDSRag) VALUES ('" & strNomeCompleto & "','" & rwDatiA(0).ToString.Replace("'", "''") & "','" & rwDatiA(1).ToString.Replace("'", "''") & "','','Cliente',0,0)"
                     cmdDatiD = New OleDbCommand(strSQL, objConnection)
                     rwDatiE = cmdDatiD.ExecuteScalar()
 
-                    strSQL = "SELECT ID FROM ContiPD WHERE (Piva='" & rwDatiA(0).ToString.Replace("'", "''") & "' AND Piva<>"") OR (CF='" & rwDatiA(1).ToString.Replace("'", "''") & "' AND FC<>"")"
+                    strSQL = "SELECT ID FROM ContiPD WHERE (Piva='" & rwDatiA(0).ToString.Replace("'", "''") & "' AND Piva<>'') OR (CODFISC='" & rwDatiA(1).ToString.Replace("'", "''") & "' AND CODFISC<>'') OR (Piva='" & rwDatiA(0).ToString.Replace("'", "''") & "' AND CODFISC='" & rwDatiA(1).ToString.Replace("'", "''") & "' AND Descrizione='" & strNomeCompleto & "')"
                     cmdDatiC = New OleDbCommand(strSQL, objConnection)
                     rwDatiC = cmdDatiC.ExecuteReader()
                     rwDatiC.Read()
@@ -481,8 +483,10 @@ Partial Public Class PartitaDoppia
         End If
 
 
-        ' The close is reached only when no earlier step has thrown.
-        If objConnection.State = ConnectionState.Open Then objConnection.Close()
+        Finally
+            ' The close is reached whether or not an earlier step has thrown.
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
+        End Try
 
     End Sub
 
