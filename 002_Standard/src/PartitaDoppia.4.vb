@@ -104,6 +104,7 @@ Partial Public Class PartitaDoppia
         ' starting from the negated DataGridView7 amounts.
         For i = 0 To righeivaR - 1
             conto = DataGridView7.Item(0, i).Value
+            stop1 = "si"
             For j = 0 To righeivaF - 1
                 If conto = DataGridView6.Item(0, j).Value Then
                     stop1 = "no"
@@ -157,10 +158,11 @@ Partial Public Class PartitaDoppia
         flagex = 0
 
 
-        ' Third pass. Rates present in DataGridView8 but not in DataGridView6 get their own row,
-        ' starting from the DataGridView8 amounts.
+        ' Third pass. Rates present in DataGridView8 but in neither DataGridView6 nor DataGridView7
+        ' get their own row, starting from the DataGridView8 amounts.
         For i = 0 To righeiva - 1
             conto = DataGridView8.Item(0, i).Value
+            stop1 = "si"
             For j = 0 To righeivaF - 1
                 If conto = DataGridView6.Item(0, j).Value Then
                     stop1 = "no"
@@ -168,6 +170,11 @@ Partial Public Class PartitaDoppia
                 Else
                     stop1 = "si"
 
+                End If
+            Next
+            For j = 0 To righeivaR - 1
+                If conto = DataGridView7.Item(0, j).Value Then
+                    stop1 = "no"
                 End If
             Next
             If stop1 = "si" Then
@@ -291,9 +298,8 @@ Partial Public Class PartitaDoppia
                 Xdr2.Close()
                 If totiva > 0 Then
 
-                    ' Rows are later written at index ive. That is this new row only while every
-                    ' earlier rate also added one.
-                    DataGridView6.Rows.Add(1)
+                    ' Rows are later written at index qq, the row just added.
+                    qq = DataGridView6.Rows.Add(1)
                     conto = "SELECT * FROM PartitaDoppia WHERE Provenienza='Fattura' AND IVA=? AND " & filter
                     cmd2 = New System.Data.OleDb.OleDbCommand(conto, objConnection)
                     cmd2.Parameters.AddWithValue("@IVA", Xdr.Item(0))
@@ -311,16 +317,16 @@ Partial Public Class PartitaDoppia
                         ss(ive) = ss(ive) + Math.Round(1 * Xdr1.Item(5) + 1 * (Xdr1.Item(5) / 100 * Xdr1.Item(6)), 3)
 
                     Next
-                    DataGridView6.Item(0, ive).Value = Xdr.Item(0).ToString & "%"
+                    DataGridView6.Item(0, qq).Value = Xdr.Item(0).ToString & "%"
 
                     Xdr1.Close()
 
 
-                    DataGridView6.Item(1, ive).Value = grupiva(ive)
-                    DataGridView6.Item(2, ive).Value = contigv(ive)
+                    DataGridView6.Item(1, qq).Value = grupiva(ive)
+                    DataGridView6.Item(2, qq).Value = contigv(ive)
                     ' Gross is the sum of the taxable and tax totals, each built from per-line
                     ' rounded values: 150 + 33.000 = 183.000.
-                    DataGridView6.Item(3, ive).Value = Math.Round((grupiva(ive) + contigv(ive)), 3)
+                    DataGridView6.Item(3, qq).Value = Math.Round((grupiva(ive) + contigv(ive)), 3)
                 End If
 
             Next
@@ -410,7 +416,7 @@ Partial Public Class PartitaDoppia
                 Xdr2.Close()
                 If totiva > 0 Then
 
-                    DataGridView7.Rows.Add(1)
+                    qq = DataGridView7.Rows.Add(1)
                     conto = "SELECT * FROM PartitaDoppia WHERE Provenienza='FatturaR' AND IVA=? AND " & filter
                     cmd2 = New System.Data.OleDb.OleDbCommand(conto, objConnection)
                     cmd2.Parameters.AddWithValue("@IVA", Xdr.Item(0))
@@ -427,14 +433,14 @@ Partial Public Class PartitaDoppia
                         ss(ive) = ss(ive) + Math.Round(1 * Xdr1.Item(5) + 1 * (Xdr1.Item(5) / 100 * Xdr1.Item(6)), 3)
 
                     Next
-                    DataGridView7.Item(0, ive).Value = Xdr.Item(0).ToString & "%"
+                    DataGridView7.Item(0, qq).Value = Xdr.Item(0).ToString & "%"
 
                     Xdr1.Close()
 
 
-                    DataGridView7.Item(1, ive).Value = grupiva(ive)
-                    DataGridView7.Item(2, ive).Value = contigv(ive)
-                    DataGridView7.Item(3, ive).Value = Math.Round((grupiva(ive) + contigv(ive)), 3)
+                    DataGridView7.Item(1, qq).Value = grupiva(ive)
+                    DataGridView7.Item(2, qq).Value = contigv(ive)
+                    DataGridView7.Item(3, qq).Value = Math.Round((grupiva(ive) + contigv(ive)), 3)
                 End If
 
             Next
