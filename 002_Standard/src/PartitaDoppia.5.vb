@@ -50,6 +50,7 @@ Partial Public Class PartitaDoppia
         filtro = ImpostaFiltro(filtro)
 
         Dim NumIve1 As Integer = NumIve("RC")
+        Dim qq As Integer
         DataGridView8.Rows.Clear()
 
         If NumIve1 > 0 Then
@@ -91,7 +92,7 @@ Partial Public Class PartitaDoppia
                 If NumFatResult > 0 Then
 
 
-                    DataGridView8.Rows.Add(1)
+                    qq = DataGridView8.Rows.Add(1)
                     strSQL = "SELECT * FROM PartitaDoppia WHERE Provenienza='RicevuteFiscali' AND IVA=? AND " & filtro
                     Dim objCommand3 As OleDbCommand
                     objCommand3 = New OleDbCommand(strSQL, objConnection)
@@ -111,6 +112,7 @@ Partial Public Class PartitaDoppia
                         TOTale(j) += Math.Round(((objreader3(5) / 100) * objreader3(6)) * 1, 3) 'ADD IVA
                         TOTimp(j) += Math.Round((objreader3(5)) * 1, 3) 'ADD imponibile 
                         TOTivaIndet(j) += Math.Round((objreader3(5) + ((objreader3(5) / 100) * objreader3(6))) * 1, 3)
+                    Next
 
 
                         strSQL = "SELECT Count(*) FROM PartitaDoppia WHERE Provenienza='Scontrini' AND IVA=? AND " & filtro
@@ -137,20 +139,19 @@ Partial Public Class PartitaDoppia
                             For d As Integer = 0 To NumFatResult4 - 1
 
                                 objreader8.Read()
-                                TOTale(j) += Math.Round(((objreader3(5) / 100) * objreader3(6)) * 1, 3)   'ADD IVA
-                                TOTimp(j) += Math.Round((objreader3(5)) * 1, 3)  'ADD imponibile 
-                                TOTivaIndet(j) += Math.Round((objreader3(5) + ((objreader3(5) / 100) * objreader3(6))) * 1, 3)
+                                TOTale(j) += Math.Round(((objreader8(5) / 100) * objreader8(6)) * 1, 3)   'ADD IVA
+                                TOTimp(j) += Math.Round((objreader8(5)) * 1, 3)  'ADD imponibile 
+                                TOTivaIndet(j) += Math.Round((objreader8(5) + ((objreader8(5) / 100) * objreader8(6))) * 1, 3)
                             Next
 
                             objreader8.Close()
                         End If
-                    Next
-                    DataGridView8.Item(0, j).Value = objReader(0).ToString & "%"
+                    DataGridView8.Item(0, qq).Value = objReader(0).ToString & "%"
                     objreader3.Close()
-                    DataGridView8.Item(1, j).Value = TOTimp(j)
-                    DataGridView8.Item(2, j).Value = TOTale(j)
+                    DataGridView8.Item(1, qq).Value = TOTimp(j)
+                    DataGridView8.Item(2, qq).Value = TOTale(j)
                     ' Column 3 shows taxable plus VAT for the rate, e.g. 100 + 22 = 122.
-                    DataGridView8.Item(3, j).Value = Math.Round(TOTimp(j) + TOTale(j), 3)
+                    DataGridView8.Item(3, qq).Value = Math.Round(TOTimp(j) + TOTale(j), 3)
                 End If
 
             Next
@@ -191,7 +192,7 @@ Partial Public Class PartitaDoppia
                     If NumFatResult2 > 0 Then
 
 
-                        DataGridView8.Rows.Add(1)
+                        qq = DataGridView8.Rows.Add(1)
                         strSQL = "SELECT * FROM PartitaDoppia WHERE Provenienza='Scontrini' AND IVA=? AND " & filtro
                         Dim objCommand5 As OleDbCommand
                         objCommand5 = New OleDbCommand(strSQL, objConnection)
@@ -211,11 +212,11 @@ Partial Public Class PartitaDoppia
                             TOTivaIndet(e) += Math.Round((objreader5(5) + ((objreader5(5) / 100) * objreader5(6))) * 1, 3)
 
                         Next
-                        DataGridView8.Item(0, e).Value = objreader6(0).ToString & "%"
+                        DataGridView8.Item(0, qq).Value = objreader6(0).ToString & "%"
                         objreader5.Close()
-                        DataGridView8.Item(1, e).Value = TOTimp(e)
-                        DataGridView8.Item(2, e).Value = TOTale(e)
-                        DataGridView8.Item(3, e).Value = Math.Round(TOTimp(e) + TOTale(e), 3)
+                        DataGridView8.Item(1, qq).Value = TOTimp(e)
+                        DataGridView8.Item(2, qq).Value = TOTale(e)
+                        DataGridView8.Item(3, qq).Value = Math.Round(TOTimp(e) + TOTale(e), 3)
                     End If
                 Next
                 objreader6.Close()
@@ -394,7 +395,7 @@ Partial Public Class PartitaDoppia
         Dim strSQL4 As String = "SELECT IDProvenienza,Provenienza FROM PartitaDoppia WHERE ID=?"
         Dim objCommand4 As OleDbCommand
         objCommand4 = New OleDbCommand(strSQL4, objConnection)
-        objCommand4.Parameters.AddWithValue("?", DataGridView5.Item(0, DataGridView5.CurrentRow.Index).Value)
+        objCommand4.Parameters.AddWithValue("?", CInt(TextBox36.Text))
         Dim objReader4 As OleDbDataReader
         objReader4 = objCommand4.ExecuteReader
         objReader4.Read()
@@ -434,9 +435,8 @@ Partial Public Class PartitaDoppia
 
         Dim objCommand As OleDbCommand
         objCommand = New OleDbCommand(strSQL, objConnection)
-        ' This reads by TextBox36, while the permission check above reads by the grid's current
-        ' row. They match only because DataGridView5_CellClick copies that row's ID into
-        ' TextBox36. CInt throws if the text is not numeric.
+        ' This reads by TextBox36, as does the permission check above. DataGridView5_CellClick
+        ' copies the clicked row's ID into TextBox36. CInt throws if the text is not numeric.
         objCommand.Parameters.AddWithValue("?", CInt(TextBox36.Text))
         Dim objReader As OleDbDataReader
         objReader = objCommand.ExecuteReader
