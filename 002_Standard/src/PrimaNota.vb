@@ -18,8 +18,8 @@ Public Class PrimaNota
     Dim CF_FORNITORI(CInt(NumeroFornitori() - 1)) As String
     Dim PIVA_FORNITORI(CInt(NumeroFornitori() - 1)) As String
     ''' <summary>
-    ''' Print paging state that must survive between PrintPage calls. It is reset only when the last
-    ''' page is drawn.
+    ''' Print paging state that must survive between PrintPage calls. It is reset when the last
+    ''' page is drawn or when drawing a page fails.
     ''' </summary>
     Dim NumPagParziale As Integer = 1
     Dim STARTC As Integer = 0
@@ -122,7 +122,7 @@ Public Class PrimaNota
 
     Private Sub riempicomboclienti()
         ' Any failure shows a message and appends one line to Error.log in the startup folder. The
-        ' connection is left in whatever state it had reached.
+        ' connection is closed.
         On Error GoTo L0
 
         ComboBox3.Items.Clear()
@@ -150,11 +150,11 @@ Public Class PrimaNota
                 Else
                     ComboBox3.Items.Add(objReader1.Item(2) & " " & objReader1.Item(3))
                 End If
-                ' Unlike the supplier fill, a null ID, fiscal code or VAT number here raises an
+                ' Unlike the supplier fill, a null ID here raises an
                 ' error handled at L0, which stops filling at that row.
                 CLIENTE(i) = objReader1.Item(0)
-                CF_CLIENTE(i) = objReader1.Item(4)
-                PIVA_CLIENTE(i) = objReader1.Item(5)
+                CF_CLIENTE(i) = objReader1.Item(4).ToString
+                PIVA_CLIENTE(i) = objReader1.Item(5).ToString
 
             Next
             objReader1.Close()
@@ -162,6 +162,7 @@ Public Class PrimaNota
         If objConnection.State = ConnectionState.Open Then objConnection.Close()
         Exit Sub
 L0:
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
         If Err.Number <> 0 Then
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbNewLine & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim LogFile As String = Application.StartupPath & "\Error.log"
@@ -977,12 +978,20 @@ L0:
             e.HasMorePages = True
             NumPagParziale = NumPagParziale + 1
         End If
+        font.Dispose() : fontgrande.Dispose() : fontmedio.Dispose() : fontperdata.Dispose() : fontperstampa.Dispose() : fontpiccolo.Dispose()
         If Not objConnection.State = ConnectionState.Open Then
         Else
             objConnection.Close()
         End If
         Exit Sub
 L0:
+        e.HasMorePages = False
+        STARTC = 0
+        ENDC = 0
+        NumPagParziale = 1
+        RIGHEfatte = 0
+        font.Dispose() : fontgrande.Dispose() : fontmedio.Dispose() : fontperdata.Dispose() : fontperstampa.Dispose() : fontpiccolo.Dispose()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
         If Err.Number <> 0 Then
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbNewLine & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim LogFile As String = Application.StartupPath & "\Error.log"
@@ -1045,7 +1054,7 @@ L0:
     End Sub
     Private Sub CercaCFCliente()
         For i As Integer = 0 To CF_CLIENTE.Length - 1
-            If CF_CLIENTE.GetValue(i).ToString = TextBox13.Text Then
+            If CF_CLIENTE(i) = TextBox13.Text Then
                 ComboBox3.SelectedIndex = i
             End If
         Next
@@ -1059,7 +1068,7 @@ L0:
     End Sub
     Private Sub CercaPIVACliente()
         For i As Integer = 0 To PIVA_CLIENTE.Length - 1
-            If PIVA_CLIENTE.GetValue(i).ToString = TextBox15.Text Then
+            If PIVA_CLIENTE(i) = TextBox15.Text Then
                 ComboBox3.SelectedIndex = i
             End If
         Next
