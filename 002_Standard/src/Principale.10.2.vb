@@ -154,9 +154,8 @@ Partial Public Class Principale
             Conto = myReader(0)
             myReader.Close()
             If Conto > 0 Then
-                ' ID is the primary key, so DISTINCT over the pair Merce, ID removes no rows. This
-                ' lists every row, not one row per Merce.
-                comando = "SELECT Distinct(Merce),ID FROM Materiale ORDER BY ID DESC"
+                ' Grouping by Merce gives one row per Merce value, paired with its highest ID.
+                comando = "SELECT Merce, Max(ID) FROM Materiale GROUP BY Merce ORDER BY Max(ID) DESC"
                 Dim comandoquery As New System.Data.OleDb.OleDbCommand(comando, MyConnection3)
                 Dim myreader2 As System.Data.OleDb.OleDbDataReader
                 myreader2 = comandoquery.ExecuteReader
