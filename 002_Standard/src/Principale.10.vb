@@ -23,6 +23,7 @@ Partial Public Class Principale
         cn = New System.Data.OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & TextBox5.Text & ";Persist Security Info=False")
         Dim queryString As String
         Try
+        Try
             If cn.State = ConnectionState.Closed Then
                 cn.Open()
             End If
@@ -1232,6 +1233,9 @@ Partial Public Class Principale
             If cn.State = ConnectionState.Open Then
                 cn.Close()
             End If
+        End Try
+        Finally
+            cn.Dispose()
         End Try
 
     End Sub
