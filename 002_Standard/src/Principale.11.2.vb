@@ -31,6 +31,10 @@ Partial Public Class Principale
         Catch ex As Exception
             If cn.State = ConnectionState.Closed Then cn.Open()
 
+            Sql = "create table TabPrivacy (ID int primary key, DPS text)"
+            Dim cmd0 As OleDbCommand = New OleDbCommand(Sql, cn)
+            Dim adp0 As OleDbDataAdapter = cmd0.ExecuteScalar
+
             Sql = "SELECT count(*) FROM Utente"
             Dim cmd1 As OleDbCommand = New OleDbCommand(Sql, cn)
             Dim rs1 As OleDbDataReader = cmd1.ExecuteReader()
@@ -74,15 +78,13 @@ Partial Public Class Principale
             End If
 
 
-            Sql = "create table TabPrivacy (ID int primary key, DPS text)"
-            Dim cmd0 As OleDbCommand = New OleDbCommand(Sql, cn)
-            Dim adp0 As OleDbDataAdapter = cmd0.ExecuteScalar
-
             Sql = "INSERT INTO TabPrivacy (ID,DPS ) VALUES (0,'20111024')"
             Dim cmd03 As OleDbCommand = New OleDbCommand(Sql, cn)
             Dim adp03 As OleDbDataAdapter = cmd03.ExecuteScalar
 
 
+            If cn.State = ConnectionState.Open Then cn.Close()
+        Finally
             If cn.State = ConnectionState.Open Then cn.Close()
         End Try
     End Sub
@@ -117,6 +119,8 @@ Partial Public Class Principale
 
 
             If cn.State = ConnectionState.Open Then cn.Close()
+        Finally
+            If cn.State = ConnectionState.Open Then cn.Close()
         End Try
     End Sub
 
@@ -150,6 +154,8 @@ Partial Public Class Principale
             Sql = "INSERT INTO TABNumeroAssistenza (ID,NumeroAssistenza) VALUES (0,1000000)"
             Dim cmd03 As OleDbCommand = New OleDbCommand(Sql, cn)
             Dim adp03 As OleDbDataAdapter = cmd03.ExecuteScalar
+            If cn.State = ConnectionState.Open Then cn.Close()
+        Finally
             If cn.State = ConnectionState.Open Then cn.Close()
         End Try
     End Sub
@@ -206,6 +212,8 @@ Partial Public Class Principale
 
             If cn.State = ConnectionState.Open Then cn.Close()
 
+        Finally
+            If cn.State = ConnectionState.Open Then cn.Close()
         End Try
     End Sub
 
@@ -248,6 +256,8 @@ Partial Public Class Principale
             If cn.State = ConnectionState.Open Then cn.Close()
         Catch ex As Exception
 
+        Finally
+            If cn.State = ConnectionState.Open Then cn.Close()
         End Try
 
     End Sub
@@ -290,6 +300,8 @@ Partial Public Class Principale
             Dim adp01 As OleDbDataAdapter = cmd01.ExecuteScalar
 
             If cn.State = ConnectionState.Open Then cn.Close()
+        Finally
+            If cn.State = ConnectionState.Open Then cn.Close()
         End Try
     End Sub
 
@@ -326,6 +338,8 @@ Partial Public Class Principale
             Dim adp02 As OleDbDataAdapter = cmd02.ExecuteScalar
 
             If cn.State = ConnectionState.Open Then cn.Close()
+        Finally
+            If cn.State = ConnectionState.Open Then cn.Close()
         End Try
     End Sub
 
@@ -352,7 +366,7 @@ Partial Public Class Principale
         Catch ex As Exception
             If cn.State = ConnectionState.Closed Then cn.Open()
 
-            Sql = "alter table FattureR add column NumeroRBis text 255"
+            Sql = "alter table FattureR add column NumeroRBis text(255)"
             Dim cmd0 As OleDbCommand = New OleDbCommand(Sql, cn)
             Dim adp0 As OleDbDataAdapter = cmd0.ExecuteScalar
 
@@ -360,6 +374,8 @@ Partial Public Class Principale
             Dim cmd02 As OleDbCommand = New OleDbCommand(Sql, cn)
             Dim adp02 As OleDbDataAdapter = cmd02.ExecuteScalar
 
+            If cn.State = ConnectionState.Open Then cn.Close()
+        Finally
             If cn.State = ConnectionState.Open Then cn.Close()
         End Try
     End Sub
@@ -391,6 +407,8 @@ Partial Public Class Principale
             Dim adp0 As OleDbDataAdapter = cmd0.ExecuteScalar
 
 
+            If cn.State = ConnectionState.Open Then cn.Close()
+        Finally
             If cn.State = ConnectionState.Open Then cn.Close()
         End Try
     End Sub
@@ -445,6 +463,8 @@ Partial Public Class Principale
             Dim adp03 As OleDbDataAdapter = cmd03.ExecuteScalar
 
             If cn.State = ConnectionState.Open Then cn.Close()
+        Finally
+            If cn.State = ConnectionState.Open Then cn.Close()
         End Try
     End Sub
 
@@ -497,6 +517,8 @@ Partial Public Class Principale
             Dim adp03 As OleDbDataAdapter = cmd03.ExecuteScalar
 
             If cn.State = ConnectionState.Open Then cn.Close()
+        Finally
+            If cn.State = ConnectionState.Open Then cn.Close()
         End Try
     End Sub
 
@@ -527,6 +549,8 @@ Partial Public Class Principale
             adp0 = cmd0.ExecuteScalar
             If cn.State = ConnectionState.Open Then cn.Close()
 
+        Finally
+            If cn.State = ConnectionState.Open Then cn.Close()
         End Try
     End Sub
     'Creazione Tabella Fornitori modifica per NomeMerce
@@ -562,6 +586,8 @@ Partial Public Class Principale
 
             If cn.State = ConnectionState.Open Then cn.Close()
 
+        Finally
+            If cn.State = ConnectionState.Open Then cn.Close()
         End Try
     End Sub
 #End Region
