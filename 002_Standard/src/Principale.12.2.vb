@@ -71,6 +71,8 @@ Partial Public Class Principale
             If ConnessioneBackup.State = ConnectionState.Open Then
                 ConnessioneBackup.Close()
             End If
+        Finally
+            ConnessioneBackup.Close()
         End Try
     End Sub
 
@@ -112,6 +114,8 @@ Partial Public Class Principale
             If ConnessioneBackup.State = ConnectionState.Open Then
                 ConnessioneBackup.Close()
             End If
+        Finally
+            ConnessioneBackup.Close()
         End Try
     End Sub
 
@@ -151,6 +155,8 @@ Partial Public Class Principale
             If ConnessioneBackup.State = ConnectionState.Open Then
                 ConnessioneBackup.Close()
             End If
+        Finally
+            ConnessioneBackup.Close()
         End Try
 
         ' Each column has its own Try, so a missing LAC does not stop VISITA and Buste from being
@@ -185,6 +191,8 @@ Partial Public Class Principale
             If ConnessioneBackup.State = ConnectionState.Open Then
                 ConnessioneBackup.Close()
             End If
+        Finally
+            ConnessioneBackup.Close()
         End Try
 
         ' This block is the same as the VISITA block but for Buste. Existing rows end at 0.
@@ -215,6 +223,8 @@ Partial Public Class Principale
             If ConnessioneBackup.State = ConnectionState.Open Then
                 ConnessioneBackup.Close()
             End If
+        Finally
+            ConnessioneBackup.Close()
         End Try
     End Sub
 
@@ -254,6 +264,8 @@ Partial Public Class Principale
             If ConnessioneBackup.State = ConnectionState.Open Then
                 ConnessioneBackup.Close()
             End If
+        Finally
+            ConnessioneBackup.Close()
         End Try
     End Sub
 
@@ -294,6 +306,8 @@ Partial Public Class Principale
             If ConnessioneBackup.State = ConnectionState.Open Then
                 ConnessioneBackup.Close()
             End If
+        Finally
+            ConnessioneBackup.Close()
         End Try
 
         ' Same probe and backfill for ContenutoFatturaR.
@@ -324,6 +338,8 @@ Partial Public Class Principale
             If ConnessioneBackup.State = ConnectionState.Open Then
                 ConnessioneBackup.Close()
             End If
+        Finally
+            ConnessioneBackup.Close()
         End Try
 
         ' Same probe and backfill for ContenutoRicevutaFiscale.
@@ -354,6 +370,8 @@ Partial Public Class Principale
             If ConnessioneBackup.State = ConnectionState.Open Then
                 ConnessioneBackup.Close()
             End If
+        Finally
+            ConnessioneBackup.Close()
         End Try
 
         ' Same probe and backfill for ContenutoOrdinazione.
@@ -384,6 +402,8 @@ Partial Public Class Principale
             If ConnessioneBackup.State = ConnectionState.Open Then
                 ConnessioneBackup.Close()
             End If
+        Finally
+            ConnessioneBackup.Close()
         End Try
 
         ' Same probe and backfill for ContenutoPreventivo.
@@ -414,6 +434,8 @@ Partial Public Class Principale
             If ConnessioneBackup.State = ConnectionState.Open Then
                 ConnessioneBackup.Close()
             End If
+        Finally
+            ConnessioneBackup.Close()
         End Try
     End Sub
 
@@ -456,6 +478,8 @@ Partial Public Class Principale
             If ConnessioneBackup.State = ConnectionState.Open Then
                 ConnessioneBackup.Close()
             End If
+        Finally
+            ConnessioneBackup.Close()
         End Try
     End Sub
 
@@ -498,6 +522,8 @@ Partial Public Class Principale
             If ConnessioneBackup.State = ConnectionState.Open Then
                 ConnessioneBackup.Close()
             End If
+        Finally
+            ConnessioneBackup.Close()
         End Try
     End Sub
 
@@ -539,6 +565,8 @@ Partial Public Class Principale
             If ConnessioneBackup.State = ConnectionState.Open Then
                 ConnessioneBackup.Close()
             End If
+        Finally
+            ConnessioneBackup.Close()
         End Try
     End Sub
 
