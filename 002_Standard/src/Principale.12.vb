@@ -154,7 +154,7 @@ Partial Public Class Principale
             If conn.State = ConnectionState.Open Then conn.Close()
 
         Catch ex As Exception
-
+            If conn.State = ConnectionState.Open Then conn.Close()
         End Try
     End Sub
 
@@ -197,6 +197,7 @@ Partial Public Class Principale
             query = "create table IvaPreventivi (ID Counter primary key, IDFattura int,IVA1 int,IVA2 int,IVA3 int,IVA4 int)"
             Dim cmd2 As New OleDbCommand(query, conn)
             Dim adapter2 As OleDbDataAdapter = cmd2.ExecuteScalar
+            Try
 
             Dim cmd As OleDbCommand
             Dim myData As OleDbDataReader
@@ -223,14 +224,14 @@ Partial Public Class Principale
                     Dim cmd7 As OleDbCommand
                     Dim adapter7 As OleDbDataAdapter
                     myData2.Read()
-                    ' The current culture turns this string into a Date, so the day/month/year
-                    ' order holds only under a day-first culture. For example, Giorno 5, Mese 3,
-                    ' Anno 2012 gives "5/3/2012", which is read as 5 March 2012.
-                    Data = myData2(1) & "/" & myData2(2) & "/" & myData2(3)
+                    ' The Date is built from its day, month and year parts, so it does not
+                    ' depend on the current culture. For example, Giorno 5, Mese 3,
+                    ' Anno 2012 gives 5 March 2012.
+                    Data = New Date(CInt(myData2(3)), CInt(myData2(2)), CInt(myData2(1)))
                     'Controlla data per assegnare le aliquote iva
-                    If Data < "17/09/2011" Then
+                    If Data < New Date(2011, 9, 17) Then
                         query = "INSERT INTO IvaPreventivi (IDFattura,IVA1,IVA2,IVA3,IVA4) VALUES (?,0,4,10,20)"
-                    ElseIf Data < "01/10/2013" Then
+                    ElseIf Data < New Date(2013, 10, 1) Then
                         query = "INSERT INTO IvaPreventivi (IDFattura,IVA1,IVA2,IVA3,IVA4) VALUES (?,0,4,10,21)"
                     Else
                         query = "INSERT INTO IvaPreventivi (IDFattura,IVA1,IVA2,IVA3,IVA4) VALUES (?,0,4,10,22)"
@@ -244,7 +245,16 @@ Partial Public Class Principale
                 Next
                 myData2.Close()
             End If
-            If conn.State = ConnectionState.Open Then conn.Close()
+            Catch ex2 As Exception
+                ' A partly filled table is removed, so the next run builds it again.
+                conn.Close()
+                conn.Open()
+                Dim cmd9 As New OleDbCommand("drop table IvaPreventivi", conn)
+                cmd9.ExecuteNonQuery()
+                Throw
+            Finally
+                If conn.State = ConnectionState.Open Then conn.Close()
+            End Try
         End Try
     End Sub
 
@@ -285,6 +295,7 @@ Partial Public Class Principale
             query = "create table IvaOrdinazioni (ID Counter primary key, IDFattura int,IVA1 int,IVA2 int,IVA3 int,IVA4 int)"
             Dim cmd2 As New OleDbCommand(query, conn)
             Dim adapter2 As OleDbDataAdapter = cmd2.ExecuteScalar
+            Try
 
             Dim cmd As OleDbCommand
             Dim myData As OleDbDataReader
@@ -308,12 +319,12 @@ Partial Public Class Principale
                     Dim cmd7 As OleDbCommand
                     Dim adapter7 As OleDbDataAdapter
                     myData2.Read()
-                    ' The date is built under the current culture, as for quotes.
-                    Data = myData2(1) & "/" & myData2(2) & "/" & myData2(3)
+                    ' The date is built from its parts, as for quotes.
+                    Data = New Date(CInt(myData2(3)), CInt(myData2(2)), CInt(myData2(1)))
                     'Controlla data per assegnare le aliquote iva
-                    If Data < "17/09/2011" Then
+                    If Data < New Date(2011, 9, 17) Then
                         query = "INSERT INTO IvaOrdinazioni (IDFattura,IVA1,IVA2,IVA3,IVA4) VALUES (?,0,4,10,20)"
-                    ElseIf Data < "01/10/2013" Then
+                    ElseIf Data < New Date(2013, 10, 1) Then
                         query = "INSERT INTO IvaOrdinazioni (IDFattura,IVA1,IVA2,IVA3,IVA4) VALUES (?,0,4,10,21)"
                     Else
                         query = "INSERT INTO IvaOrdinazioni (IDFattura,IVA1,IVA2,IVA3,IVA4) VALUES (?,0,4,10,22)"
@@ -326,7 +337,15 @@ Partial Public Class Principale
                 Next
                 myData2.Close()
             End If
-            If conn.State = ConnectionState.Open Then conn.Close()
+            Catch ex2 As Exception
+                conn.Close()
+                conn.Open()
+                Dim cmd9 As New OleDbCommand("drop table IvaOrdinazioni", conn)
+                cmd9.ExecuteNonQuery()
+                Throw
+            Finally
+                If conn.State = ConnectionState.Open Then conn.Close()
+            End Try
         End Try
     End Sub
 
@@ -368,6 +387,7 @@ Partial Public Class Principale
             query = "create table IvaRicFisc (ID Counter primary key, IDFattura int,IVA1 int,IVA2 int,IVA3 int,IVA4 int)"
             Dim cmd2 As New OleDbCommand(query, conn)
             Dim adapter2 As OleDbDataAdapter = cmd2.ExecuteScalar
+            Try
 
             Dim cmd As OleDbCommand
             Dim myData As OleDbDataReader
@@ -391,12 +411,12 @@ Partial Public Class Principale
                     Dim cmd7 As OleDbCommand
                     Dim adapter7 As OleDbDataAdapter
                     myData2.Read()
-                    ' The date is built under the current culture, as for quotes.
-                    Data = myData2(1) & "/" & myData2(2) & "/" & myData2(3)
+                    ' The date is built from its parts, as for quotes.
+                    Data = New Date(CInt(myData2(3)), CInt(myData2(2)), CInt(myData2(1)))
                     'Controlla data per assegnare le aliquote iva
-                    If Data < "17/09/2011" Then
+                    If Data < New Date(2011, 9, 17) Then
                         query = "INSERT INTO IvaRicFisc (IDFattura,IVA1,IVA2,IVA3,IVA4) VALUES (?,0,4,10,20)"
-                    ElseIf Data < "01/10/2013" Then
+                    ElseIf Data < New Date(2013, 10, 1) Then
                         query = "INSERT INTO IvaRicFisc (IDFattura,IVA1,IVA2,IVA3,IVA4) VALUES (?,0,4,10,21)"
                     Else
                         query = "INSERT INTO IvaRicFisc (IDFattura,IVA1,IVA2,IVA3,IVA4) VALUES (?,0,4,10,22)"
@@ -408,7 +428,15 @@ Partial Public Class Principale
                 Next
                 myData2.Close()
             End If
-            If conn.State = ConnectionState.Open Then conn.Close()
+            Catch ex2 As Exception
+                conn.Close()
+                conn.Open()
+                Dim cmd9 As New OleDbCommand("drop table IvaRicFisc", conn)
+                cmd9.ExecuteNonQuery()
+                Throw
+            Finally
+                If conn.State = ConnectionState.Open Then conn.Close()
+            End Try
         End Try
     End Sub
 
@@ -448,6 +476,7 @@ Partial Public Class Principale
             query = "create table IvaFattureR (ID Counter primary key, IDFattura int,IVA1 int,IVA2 int,IVA3 int,IVA4 int)"
             Dim cmd2 As New OleDbCommand(query, conn)
             Dim adapter2 As OleDbDataAdapter = cmd2.ExecuteScalar
+            Try
 
             Dim cmd As OleDbCommand
             Dim myData As OleDbDataReader
@@ -471,12 +500,12 @@ Partial Public Class Principale
                     Dim cmd7 As OleDbCommand
                     Dim adapter7 As OleDbDataAdapter
                     myData2.Read()
-                    ' The date is built under the current culture, as for quotes.
-                    Data = myData2(1) & "/" & myData2(2) & "/" & myData2(3)
+                    ' The date is built from its parts, as for quotes.
+                    Data = New Date(CInt(myData2(3)), CInt(myData2(2)), CInt(myData2(1)))
                     'Controlla data per assegnare le aliquote iva
-                    If Data < "17/09/2011" Then
+                    If Data < New Date(2011, 9, 17) Then
                         query = "INSERT INTO IvaFattureR (IDFattura,IVA1,IVA2,IVA3,IVA4) VALUES (?,0,4,10,20)"
-                    ElseIf Data < "01/10/2013" Then
+                    ElseIf Data < New Date(2013, 10, 1) Then
                         query = "INSERT INTO IvaFattureR (IDFattura,IVA1,IVA2,IVA3,IVA4) VALUES (?,0,4,10,21)"
                     Else
                         query = "INSERT INTO IvaFattureR (IDFattura,IVA1,IVA2,IVA3,IVA4) VALUES (?,0,4,10,22)"
@@ -490,7 +519,15 @@ Partial Public Class Principale
                 Next
                 myData2.Close()
             End If
-            If conn.State = ConnectionState.Open Then conn.Close()
+            Catch ex2 As Exception
+                conn.Close()
+                conn.Open()
+                Dim cmd9 As New OleDbCommand("drop table IvaFattureR", conn)
+                cmd9.ExecuteNonQuery()
+                Throw
+            Finally
+                If conn.State = ConnectionState.Open Then conn.Close()
+            End Try
         End Try
     End Sub
 
