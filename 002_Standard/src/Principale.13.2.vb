@@ -81,6 +81,9 @@ Partial Public Class Principale
         Exit Sub
 Errore:
         If Err.Number <> 0 Then
+            If objConnection.State = ConnectionState.Open Then
+                objConnection.Close()
+            End If
 
             MsgBox("Unexpected error" + Str$(Err.Number) + " in Form " & Me.Name.ToString & vbCrLf + "Contattare il Fornitore del Software per segnalare l'errore.")
             ' The final True argument appends to Error.log instead of overwriting it.
@@ -98,9 +101,8 @@ Errore:
 
         Differenza = Cifra.ToString.Replace(".", ",")
 
-        ' The comma test looks at the unconverted text, while the padding works on the converted
-        ' copy.
-        If Cifra.ToString.Contains(",") Then
+        ' The comma test and the padding both work on the converted copy.
+        If Differenza.Contains(",") Then
             ' A comma in second-to-last place means exactly one decimal digit.
             If Differenza(Differenza.Length - 2) = "," Then
                 Differenza = Differenza + "0"
@@ -205,7 +207,7 @@ Errore:
                 DbMySql.Open()
             End If
             Dim sql As String
-            sql = "create table BAdvisor (ID counter primary key,Bsso text(255),BTot text(255),Bica text(255),Bino text(255),Boni text(255),Bita text(255),Brio text(255),Bunt text(255),Bnet text(255))"
+            sql = "create table BAdvisor (ID int auto_increment primary key,Bsso text(255),BTot text(255),Bica text(255),Bino text(255),Boni text(255),Bita text(255),Brio text(255),Bunt text(255),Bnet text(255))"
 
             Dim cmd As New MySql.Data.MySqlClient.MySqlCommand(sql, DbMySql)
             Dim MyReader As MySql.Data.MySqlClient.MySqlDataAdapter = cmd.ExecuteScalar
@@ -221,6 +223,8 @@ Errore:
             If DbMySql.State = ConnectionState.Open Then
                 DbMySql.Close()
             End If
+        Finally
+            DbMySql.Dispose()
         End Try
     End Sub
     Private Sub iTabDateListini()
@@ -254,13 +258,15 @@ Errore:
             End If
             Dim sql As String
             ' Unlike BAdvisor, this table is created empty, with no default rows.
-            sql = "create table DateListini (ID Counter primary key, Listino text(255),Data text(255),UserNameListino text(255),PasswordListino text(255))"
+            sql = "create table DateListini (ID int auto_increment primary key, Listino text(255),Data text(255),UserNameListino text(255),PasswordListino text(255))"
 
             Dim cmd As New MySql.Data.MySqlClient.MySqlCommand(sql, DbMySql)
             Dim MyReader As MySql.Data.MySqlClient.MySqlDataAdapter = cmd.ExecuteScalar
             If DbMySql.State = ConnectionState.Open Then
                 DbMySql.Close()
             End If
+        Finally
+            DbMySql.Dispose()
         End Try
     End Sub
 
