@@ -25,6 +25,7 @@ Partial Public Class Principale
         Dim sqlConnection1 As MySqlConnection = New MySqlConnection("Data Source=" & TextBoxiIndirizzo.Text & ";Database=" & TextBoxiDatabase.Text & ";User=" & TextBoxiUser.Text & ";Password=" & TextBoxiPassword.Text & ";Connect Timeout=30;")
         Dim qry As String
         Try
+        Try
             ' The previous block ends by closing the connection whichever way it went, so each
             ' block opens it again here.
             If sqlConnection1.State = ConnectionState.Closed Then sqlConnection1.Open()
@@ -76,7 +77,7 @@ Partial Public Class Principale
             ' A table already present is never changed by these blocks, so a column added to a
             ' CREATE statement only reaches databases where the table does not exist yet. Existing
             ' databases need an ALTER step like the one for FattureElettroniche below.
-            qry = "create table DocFtPA (ID counter primary key, Numero int,Anno int)"
+            qry = "create table DocFtPA (ID int auto_increment primary key, Numero int,Anno int)"
             Dim cmd As MySqlCommand = New MySqlCommand(qry, sqlConnection1)
             Dim Adp As MySqlDataAdapter = cmd.ExecuteScalar
             If sqlConnection1.State = ConnectionState.Open Then sqlConnection1.Close()
@@ -94,7 +95,7 @@ Partial Public Class Principale
             If sqlConnection1.State = ConnectionState.Closed Then sqlConnection1.Open()
             ' This CREATE must run before the next block, because the ALTER statements there need
             ' FattureElettroniche to exist.
-            qry = "create table FattureElettroniche (ID counter primary key, FattID int, Numero int,Anno int,Mese int,Giorno int,Numerazione text(255),Generata text(255),Firmata text(255),Spedita text(255),Archiviata text(255),DOC int)"
+            qry = "create table FattureElettroniche (ID int auto_increment primary key, FattID int, Numero int,Anno int,Mese int,Giorno int,Numerazione text(255),Generata text(255),Firmata text(255),Spedita text(255),Archiviata text(255),DOC int)"
             Dim cmd As MySqlCommand = New MySqlCommand(qry, sqlConnection1)
             Dim Adp As MySqlDataAdapter = cmd.ExecuteScalar
             If sqlConnection1.State = ConnectionState.Open Then sqlConnection1.Close()
@@ -102,9 +103,9 @@ Partial Public Class Principale
         Try
             If sqlConnection1.State = ConnectionState.Closed Then sqlConnection1.Open()
             ' This one probe decides whether all four extra columns are added; it does not check
-            ' them one by one. The CREATE above does not include Chiaro, so a table created a
+            ' them one by one. The CREATE above does not include ModChiaro, so a table created a
             ' moment ago always fails this probe and goes through the ALTER steps as well.
-            qry = "SELECT count(Chiaro) FROM FattureElettroniche"
+            qry = "SELECT count(ModChiaro) FROM FattureElettroniche"
             Dim command As MySqlCommand = New MySqlCommand(qry, sqlConnection1)
             Dim dataReader As MySqlDataReader = command.ExecuteReader()
             dataReader.Read()
@@ -116,16 +117,16 @@ Partial Public Class Principale
             ' The four ALTER statements run one after another on the same connection. If any of
             ' them fails, for example because that column already exists, the remaining ones are
             ' skipped and the exception leaves the method.
-            qry = "Alter table FattureElettroniche add column ModChiaro memo"
+            qry = "Alter table FattureElettroniche add column ModChiaro longtext"
             Dim cmd As MySqlCommand = New MySqlCommand(qry, sqlConnection1)
             Dim Adp As MySqlDataAdapter = cmd.ExecuteScalar
-            qry = "Alter table FattureElettroniche add column ModXML memo"
+            qry = "Alter table FattureElettroniche add column ModXML longtext"
             cmd = New MySqlCommand(qry, sqlConnection1)
             Adp = cmd.ExecuteScalar
             qry = "Alter table FattureElettroniche add column NomeFile text(255)"
             cmd = New MySqlCommand(qry, sqlConnection1)
             Adp = cmd.ExecuteScalar
-            qry = "Alter table FattureElettroniche add column FileFirmato memo"
+            qry = "Alter table FattureElettroniche add column FileFirmato longtext"
             cmd = New MySqlCommand(qry, sqlConnection1)
             Adp = cmd.ExecuteScalar
             ' Only reached when all four ALTER statements succeed.
@@ -146,7 +147,7 @@ Partial Public Class Principale
             ' Every Salva table carries IDFattura to tie its rows to an invoice. Only ID is
             ' declared unique, so nothing stops one invoice from having several rows in the same
             ' table.
-            qry = "create table FattureElettronicheIntestazioneSalvaDT (ID counter primary key, IDFattura int,IDPaese text(255),IDCodice text(255),ProgressivoInvio text(255),FormatoTrasmissione text(255),CodiceDestinatario text(255),Telefono text(255),Mail text(255))"
+            qry = "create table FattureElettronicheIntestazioneSalvaDT (ID int auto_increment primary key, IDFattura int,IDPaese text(255),IDCodice text(255),ProgressivoInvio text(255),FormatoTrasmissione text(255),CodiceDestinatario text(255),Telefono text(255),Mail text(255))"
             Dim cmd As MySqlCommand = New MySqlCommand(qry, sqlConnection1)
             Dim Adp As MySqlDataAdapter = cmd.ExecuteScalar
             If sqlConnection1.State = ConnectionState.Open Then sqlConnection1.Close()
@@ -164,7 +165,7 @@ Partial Public Class Principale
             If sqlConnection1.State = ConnectionState.Closed Then sqlConnection1.Open()
             ' After ID and IDFattura, the column list matches FtPAIntestazioneCP column for
             ' column, so the same field names apply to both tables.
-            qry = "create table FattureElettronicheIntestazioneSalvaCP (ID counter primary key, IDFattura int, IDPaeseCP text(255),IDCodiceCP text(255),CodiceFiscaleCP text(255),PGCP text(255),DenominazioneCP text(255),NomeCP text(255),CognomeCP text(255),TitoloCP text(255), EoriCP text(255), "
+            qry = "create table FattureElettronicheIntestazioneSalvaCP (ID int auto_increment primary key, IDFattura int, IDPaeseCP text(255),IDCodiceCP text(255),CodiceFiscaleCP text(255),PGCP text(255),DenominazioneCP text(255),NomeCP text(255),CognomeCP text(255),TitoloCP text(255), EoriCP text(255), "
             qry += "AlboProf text(255), ProvProf text(255), NumProf text(255), DataProf text(255), RegFisc text(255),"
             qry += "IndirizzoCP text(255), CivicoCP text(255), CAPCP text(255), ComuneCP text(255), ProvinciaCP text(255),NazioneCP text(255),"
             qry += "SO text(255), IndirizzoSO text(255), CivicoSO text(255), CAPSO text(255), "
@@ -186,7 +187,7 @@ Partial Public Class Principale
             If sqlConnection1.State = ConnectionState.Open Then sqlConnection1.Close()
         Catch ex As Exception
             If sqlConnection1.State = ConnectionState.Closed Then sqlConnection1.Open()
-            qry = "create table FattureElettronicheIntestazioneSalvaRF (ID counter primary key, IDFattura int,RF text(255), IDPaeseRF text(255),IDCodiceRF text(255), CodiceFiscaleRF text(255),PGRF text(255),DenominazioneRF text(255),NomeRF text(255),CognomeRF text(255),TitoloRF text(255), EoriRF text(255))"
+            qry = "create table FattureElettronicheIntestazioneSalvaRF (ID int auto_increment primary key, IDFattura int,RF text(255), IDPaeseRF text(255),IDCodiceRF text(255), CodiceFiscaleRF text(255),PGRF text(255),DenominazioneRF text(255),NomeRF text(255),CognomeRF text(255),TitoloRF text(255), EoriRF text(255))"
             Dim cmd As MySqlCommand = New MySqlCommand(qry, sqlConnection1)
             Dim Adp As MySqlDataAdapter = cmd.ExecuteScalar
             If sqlConnection1.State = ConnectionState.Open Then sqlConnection1.Close()
@@ -202,7 +203,7 @@ Partial Public Class Principale
             If sqlConnection1.State = ConnectionState.Open Then sqlConnection1.Close()
         Catch ex As Exception
             If sqlConnection1.State = ConnectionState.Closed Then sqlConnection1.Open()
-            qry = "create table FattureElettronicheIntestazioneSalvaCC (ID counter primary key, IDFattura int, IDPaeseCC text(255),IDCodiceCC text(255),"
+            qry = "create table FattureElettronicheIntestazioneSalvaCC (ID int auto_increment primary key, IDFattura int, IDPaeseCC text(255),IDCodiceCC text(255),"
             qry += "CodiceFiscaleCC text(255),PGCC text(255),DenominazioneCC text(255),NomeCC text(255),CognomeCC text(255),TitoloCC text(255), EoriCC text(255), "
             qry += "IndirizzoCC text(255), CivicoCC text(255), CAPCC text(255), "
             qry += "ComuneCC text(255), ProvCC text(255), NazioneCC text(255))"
@@ -221,7 +222,7 @@ Partial Public Class Principale
             If sqlConnection1.State = ConnectionState.Open Then sqlConnection1.Close()
         Catch ex As Exception
             If sqlConnection1.State = ConnectionState.Closed Then sqlConnection1.Open()
-            qry = "create table FattureElettronicheIntestazioneSalvaTI (ID counter primary key, IDFattura int, TI text(255), IDPaeseTI text(255),IDCodiceTI text(255), CodiceFiscaleTI text(255),PGTI text(255),DenominazioneTI text(255),NomeTI text(255),CognomeTI text(255),TitoloTI text(255), EoriTI text(255), SoggettoEmittente text(255))"
+            qry = "create table FattureElettronicheIntestazioneSalvaTI (ID int auto_increment primary key, IDFattura int, TI text(255), IDPaeseTI text(255),IDCodiceTI text(255), CodiceFiscaleTI text(255),PGTI text(255),DenominazioneTI text(255),NomeTI text(255),CognomeTI text(255),TitoloTI text(255), EoriTI text(255), SoggettoEmittente text(255))"
             Dim cmd As MySqlCommand = New MySqlCommand(qry, sqlConnection1)
             Dim Adp As MySqlDataAdapter = cmd.ExecuteScalar
             If sqlConnection1.State = ConnectionState.Open Then sqlConnection1.Close()
@@ -241,7 +242,7 @@ Partial Public Class Principale
             ' Amounts such as ImportoRitenuta and ImportoTotDocumento are text, so SQL ordering or
             ' comparison on them works character by character. For example, '100' sorts before
             ' '20'.
-            qry = "create table FattureElettronicheCorpoSalvaDatiGeneraliDG (ID counter primary key, IDFattura int, IDFatt int, TipoDocumento text(255), Divisa text(255),Data text(255), Numero text(255),Numerazione text(255),Ritenuta text(255),ImportoRitenuta text(255),AliquotaRitenuta text(255),CausaleRitenuta text(255), Bollo text(255), ImportoTotDocumento text(255),Arrotondamento text(255), Causale text(255), Art73 text(255))"
+            qry = "create table FattureElettronicheCorpoSalvaDatiGeneraliDG (ID int auto_increment primary key, IDFattura int, IDFatt int, TipoDocumento text(255), Divisa text(255),Data text(255), Numero text(255),Numerazione text(255),Ritenuta text(255),ImportoRitenuta text(255),AliquotaRitenuta text(255),CausaleRitenuta text(255), Bollo text(255), ImportoTotDocumento text(255),Arrotondamento text(255), Causale text(255), Art73 text(255))"
             Dim cmd As MySqlCommand = New MySqlCommand(qry, sqlConnection1)
             Dim Adp As MySqlDataAdapter = cmd.ExecuteScalar
             If sqlConnection1.State = ConnectionState.Open Then sqlConnection1.Close()
@@ -257,7 +258,7 @@ Partial Public Class Principale
             If sqlConnection1.State = ConnectionState.Open Then sqlConnection1.Close()
         Catch ex As Exception
             If sqlConnection1.State = ConnectionState.Closed Then sqlConnection1.Open()
-            qry = "create table FattureElettronicheCorpoSalvaDatiGeneraliSM (ID counter primary key, IDFattura int, IDFatt int, Tipo text(255), Percentuale text(255),Importo text(255))"
+            qry = "create table FattureElettronicheCorpoSalvaDatiGeneraliSM (ID int auto_increment primary key, IDFattura int, IDFatt int, Tipo text(255), Percentuale text(255),Importo text(255))"
             Dim cmd As MySqlCommand = New MySqlCommand(qry, sqlConnection1)
             Dim Adp As MySqlDataAdapter = cmd.ExecuteScalar
             If sqlConnection1.State = ConnectionState.Open Then sqlConnection1.Close()
@@ -273,7 +274,7 @@ Partial Public Class Principale
             If sqlConnection1.State = ConnectionState.Open Then sqlConnection1.Close()
         Catch ex As Exception
             If sqlConnection1.State = ConnectionState.Closed Then sqlConnection1.Open()
-            qry = "create table FattureElettronicheCorpoSalvaDatiGeneraliCP (ID counter primary key, IDFattura int, IDFatt int, Tipo text(255), Importo text(255), Aliquota text(255), Imponibile text(255), AliquotaIVA text(255), Ritenuta text(255), Natura text(255), RifAmministrazione text(255))"
+            qry = "create table FattureElettronicheCorpoSalvaDatiGeneraliCP (ID int auto_increment primary key, IDFattura int, IDFatt int, Tipo text(255), Importo text(255), Aliquota text(255), Imponibile text(255), AliquotaIVA text(255), Ritenuta text(255), Natura text(255), RifAmministrazione text(255))"
             Dim cmd As MySqlCommand = New MySqlCommand(qry, sqlConnection1)
             Dim Adp As MySqlDataAdapter = cmd.ExecuteScalar
             If sqlConnection1.State = ConnectionState.Open Then sqlConnection1.Close()
@@ -292,7 +293,7 @@ Partial Public Class Principale
             If sqlConnection1.State = ConnectionState.Closed Then sqlConnection1.Open()
             ' NumLinea and LineaID are text in this table, while NumLinea is int in the
             ' Riferimento tables below. A join between the two compares a string with a number.
-            qry = "create table FattureElettronicheCorpoSalvaDatiBeniServiziDL (ID counter primary key, IDFattura int, IDFatt int, LineaID text(255), NumLinea text(255), Tipo text(255), Descrizione text(255), Qta text(255), UnMisura text(255), DataInizioPeriodo text(255), DataFinePeriodo text(255), PrezzoUnitario text(255), PrezzoTotale text(255), AliqIva text(255), Ritenuta text(255), Natura text(255), RifAmministrazione text(255), AliquotaIVA text(255), Natura2 text(255), SpeseAccessorie text(255), Arrotondamento text(255), ImponibileImporto text(255), Imposta text(255), EsigibilitaIVA text(255), RifNormativo text(255))"
+            qry = "create table FattureElettronicheCorpoSalvaDatiBeniServiziDL (ID int auto_increment primary key, IDFattura int, IDFatt int, LineaID text(255), NumLinea text(255), Tipo text(255), Descrizione text(255), Qta text(255), UnMisura text(255), DataInizioPeriodo text(255), DataFinePeriodo text(255), PrezzoUnitario text(255), PrezzoTotale text(255), AliqIva text(255), Ritenuta text(255), Natura text(255), RifAmministrazione text(255), AliquotaIVA text(255), Natura2 text(255), SpeseAccessorie text(255), Arrotondamento text(255), ImponibileImporto text(255), Imposta text(255), EsigibilitaIVA text(255), RifNormativo text(255))"
             Dim cmd As MySqlCommand = New MySqlCommand(qry, sqlConnection1)
             Dim Adp As MySqlDataAdapter = cmd.ExecuteScalar
             If sqlConnection1.State = ConnectionState.Open Then sqlConnection1.Close()
@@ -310,7 +311,7 @@ Partial Public Class Principale
             If sqlConnection1.State = ConnectionState.Closed Then sqlConnection1.Open()
             ' IDLinea is text here and in the SM and DG line tables, so line references are held
             ' as strings rather than numbers.
-            qry = "create table FattureElettronicheCorpoSalvaDatiBeniServiziCA (ID counter primary key, IDFattura int, IDFatt int, IDLinea text(255), Tipo text(255), Valore text(255))"
+            qry = "create table FattureElettronicheCorpoSalvaDatiBeniServiziCA (ID int auto_increment primary key, IDFattura int, IDFatt int, IDLinea text(255), Tipo text(255), Valore text(255))"
             Dim cmd As MySqlCommand = New MySqlCommand(qry, sqlConnection1)
             Dim Adp As MySqlDataAdapter = cmd.ExecuteScalar
             If sqlConnection1.State = ConnectionState.Open Then sqlConnection1.Close()
@@ -326,7 +327,7 @@ Partial Public Class Principale
             If sqlConnection1.State = ConnectionState.Open Then sqlConnection1.Close()
         Catch ex As Exception
             If sqlConnection1.State = ConnectionState.Closed Then sqlConnection1.Open()
-            qry = "create table FattureElettronicheCorpoSalvaDatiBeniServiziSM (ID counter primary key, IDFattura int, IDFatt int, IDLinea text(255), Tipo text(255), Percentuale text(255), Importo text(255))"
+            qry = "create table FattureElettronicheCorpoSalvaDatiBeniServiziSM (ID int auto_increment primary key, IDFattura int, IDFatt int, IDLinea text(255), Tipo text(255), Percentuale text(255), Importo text(255))"
             Dim cmd As MySqlCommand = New MySqlCommand(qry, sqlConnection1)
             Dim Adp As MySqlDataAdapter = cmd.ExecuteScalar
             If sqlConnection1.State = ConnectionState.Open Then sqlConnection1.Close()
@@ -343,7 +344,7 @@ Partial Public Class Principale
             If sqlConnection1.State = ConnectionState.Open Then sqlConnection1.Close()
         Catch ex As Exception
             If sqlConnection1.State = ConnectionState.Closed Then sqlConnection1.Open()
-            qry = "create table FattureElettronicheCorpoSalvaDatiBeniServiziDG (ID counter primary key, IDFattura int, IDFatt int, IDLinea text(255), Tipo text(255), RifTesto text(255), RifNumero text(255), RifData text(255))"
+            qry = "create table FattureElettronicheCorpoSalvaDatiBeniServiziDG (ID int auto_increment primary key, IDFattura int, IDFatt int, IDLinea text(255), Tipo text(255), RifTesto text(255), RifNumero text(255), RifData text(255))"
             Dim cmd As MySqlCommand = New MySqlCommand(qry, sqlConnection1)
             Dim Adp As MySqlDataAdapter = cmd.ExecuteScalar
             If sqlConnection1.State = ConnectionState.Open Then sqlConnection1.Close()
@@ -362,7 +363,7 @@ Partial Public Class Principale
             If sqlConnection1.State = ConnectionState.Closed Then sqlConnection1.Open()
             ' The OA, DCO, DCE, DR and DFC tables share an identical column list, so rows from any
             ' of them can be read with the same column names.
-            qry = "create table FattureElettronicheCorpoSalvaDatiRiferimentoOA (ID counter primary key, IDFattura int, IDFatt int, NumLinea int, IDDoc text(255), Data text(255), NumItem text(255), CodCUP text(255), CodCIG text(255))"
+            qry = "create table FattureElettronicheCorpoSalvaDatiRiferimentoOA (ID int auto_increment primary key, IDFattura int, IDFatt int, NumLinea int, IDDoc text(255), Data text(255), NumItem text(255), CodCUP text(255), CodCIG text(255))"
             Dim cmd As MySqlCommand = New MySqlCommand(qry, sqlConnection1)
             Dim Adp As MySqlDataAdapter = cmd.ExecuteScalar
             If sqlConnection1.State = ConnectionState.Open Then sqlConnection1.Close()
@@ -378,7 +379,7 @@ Partial Public Class Principale
             If sqlConnection1.State = ConnectionState.Open Then sqlConnection1.Close()
         Catch ex As Exception
             If sqlConnection1.State = ConnectionState.Closed Then sqlConnection1.Open()
-            qry = "create table FattureElettronicheCorpoSalvaDatiRiferimentoDCO (ID counter primary key, IDFattura int, IDFatt int, NumLinea int, IDDoc text(255), Data text(255), NumItem text(255), CodCUP text(255), CodCIG text(255))"
+            qry = "create table FattureElettronicheCorpoSalvaDatiRiferimentoDCO (ID int auto_increment primary key, IDFattura int, IDFatt int, NumLinea int, IDDoc text(255), Data text(255), NumItem text(255), CodCUP text(255), CodCIG text(255))"
             Dim cmd As MySqlCommand = New MySqlCommand(qry, sqlConnection1)
             Dim Adp As MySqlDataAdapter = cmd.ExecuteScalar
             If sqlConnection1.State = ConnectionState.Open Then sqlConnection1.Close()
@@ -395,7 +396,7 @@ Partial Public Class Principale
             If sqlConnection1.State = ConnectionState.Open Then sqlConnection1.Close()
         Catch ex As Exception
             If sqlConnection1.State = ConnectionState.Closed Then sqlConnection1.Open()
-            qry = "create table FattureElettronicheCorpoSalvaDatiRiferimentoDCE (ID counter primary key, IDFattura int, IDFatt int, NumLinea int, IDDoc text(255), Data text(255), NumItem text(255), CodCUP text(255), CodCIG text(255))"
+            qry = "create table FattureElettronicheCorpoSalvaDatiRiferimentoDCE (ID int auto_increment primary key, IDFattura int, IDFatt int, NumLinea int, IDDoc text(255), Data text(255), NumItem text(255), CodCUP text(255), CodCIG text(255))"
             Dim cmd As MySqlCommand = New MySqlCommand(qry, sqlConnection1)
             Dim Adp As MySqlDataAdapter = cmd.ExecuteScalar
             If sqlConnection1.State = ConnectionState.Open Then sqlConnection1.Close()
@@ -411,7 +412,7 @@ Partial Public Class Principale
             If sqlConnection1.State = ConnectionState.Open Then sqlConnection1.Close()
         Catch ex As Exception
             If sqlConnection1.State = ConnectionState.Closed Then sqlConnection1.Open()
-            qry = "create table FattureElettronicheCorpoSalvaDatiRiferimentoDR (ID counter primary key, IDFattura int, IDFatt int, NumLinea int, IDDoc text(255), Data text(255), NumItem text(255), CodCUP text(255), CodCIG text(255))"
+            qry = "create table FattureElettronicheCorpoSalvaDatiRiferimentoDR (ID int auto_increment primary key, IDFattura int, IDFatt int, NumLinea int, IDDoc text(255), Data text(255), NumItem text(255), CodCUP text(255), CodCIG text(255))"
             Dim cmd As MySqlCommand = New MySqlCommand(qry, sqlConnection1)
             Dim Adp As MySqlDataAdapter = cmd.ExecuteScalar
             If sqlConnection1.State = ConnectionState.Open Then sqlConnection1.Close()
@@ -427,7 +428,7 @@ Partial Public Class Principale
             If sqlConnection1.State = ConnectionState.Open Then sqlConnection1.Close()
         Catch ex As Exception
             If sqlConnection1.State = ConnectionState.Closed Then sqlConnection1.Open()
-            qry = "create table FattureElettronicheCorpoSalvaDatiRiferimentoDFC (ID counter primary key, IDFattura int, IDFatt int, NumLinea int, IDDoc text(255), Data text(255), NumItem text(255), CodCUP text(255), CodCIG text(255))"
+            qry = "create table FattureElettronicheCorpoSalvaDatiRiferimentoDFC (ID int auto_increment primary key, IDFattura int, IDFatt int, NumLinea int, IDDoc text(255), Data text(255), NumItem text(255), CodCUP text(255), CodCIG text(255))"
             Dim cmd As MySqlCommand = New MySqlCommand(qry, sqlConnection1)
             Dim Adp As MySqlDataAdapter = cmd.ExecuteScalar
             If sqlConnection1.State = ConnectionState.Open Then sqlConnection1.Close()
@@ -444,7 +445,7 @@ Partial Public Class Principale
             If sqlConnection1.State = ConnectionState.Open Then sqlConnection1.Close()
         Catch ex As Exception
             If sqlConnection1.State = ConnectionState.Closed Then sqlConnection1.Open()
-            qry = "create table FattureElettronicheCorpoSalvaDatiRiferimentoDSAL (ID counter primary key, IDFattura int, IDFatt int, RiferimentoFase text(255))"
+            qry = "create table FattureElettronicheCorpoSalvaDatiRiferimentoDSAL (ID int auto_increment primary key, IDFattura int, IDFatt int, RiferimentoFase text(255))"
             Dim cmd As MySqlCommand = New MySqlCommand(qry, sqlConnection1)
             Dim Adp As MySqlDataAdapter = cmd.ExecuteScalar
             If sqlConnection1.State = ConnectionState.Open Then sqlConnection1.Close()
@@ -461,7 +462,7 @@ Partial Public Class Principale
             If sqlConnection1.State = ConnectionState.Open Then sqlConnection1.Close()
         Catch ex As Exception
             If sqlConnection1.State = ConnectionState.Closed Then sqlConnection1.Open()
-            qry = "create table FattureElettronicheCorpoSalvaDatiRiferimentoDV (ID counter primary key, IDFattura int, IDFatt int, Data text(255), TotPercorso text(255))"
+            qry = "create table FattureElettronicheCorpoSalvaDatiRiferimentoDV (ID int auto_increment primary key, IDFattura int, IDFatt int, Data text(255), TotPercorso text(255))"
             Dim cmd As MySqlCommand = New MySqlCommand(qry, sqlConnection1)
             Dim Adp As MySqlDataAdapter = cmd.ExecuteScalar
             If sqlConnection1.State = ConnectionState.Open Then sqlConnection1.Close()
@@ -479,7 +480,7 @@ Partial Public Class Principale
         Catch ex As Exception
             If sqlConnection1.State = ConnectionState.Closed Then sqlConnection1.Open()
             ' DDTID is int, while NumDDT, Data and RifNumLinea are text up to 255 characters.
-            qry = "create table FattureElettronicheCorpoSalvaDatiDDTDDT (ID counter primary key, IDFattura int, IDFatt int, DDTID int, NumDDT text(255), Data text(255), RifNumLinea text(255))"
+            qry = "create table FattureElettronicheCorpoSalvaDatiDDTDDT (ID int auto_increment primary key, IDFattura int, IDFatt int, DDTID int, NumDDT text(255), Data text(255), RifNumLinea text(255))"
             Dim cmd As MySqlCommand = New MySqlCommand(qry, sqlConnection1)
             Dim Adp As MySqlDataAdapter = cmd.ExecuteScalar
             If sqlConnection1.State = ConnectionState.Open Then sqlConnection1.Close()
@@ -497,7 +498,7 @@ Partial Public Class Principale
             If sqlConnection1.State = ConnectionState.Closed Then sqlConnection1.Open()
             ' This table uses IDDDT as an int column alongside IDFattura and IDFatt. Like the
             ' rest, every descriptive and numeric field here, weights included, is text(255).
-            qry = "create table FattureElettronicheCorpoSalvaDatiDDTDT (ID counter primary key, IDFattura int, IDFatt int, IDDDT int, IDPaese text(255), IDCodice text(255), CodiceFiscale text(255), Denominazione text(255), Nome text(255), Cognome text(255), Titolo text(255), CodEORI text(255), NumLicenzaGuida text(255), MezzoTrasporto text(255), CausaleTrasporto text(255), Numcolli text(255), Descriz text(255), PesoUM text(255), PesoLordo text(255), PesoNetto text(255), DataOraRitiro text(255), DataInizioTrasporto text(255), Resa text(255), Indirizzo text(255), Civico text(255), CAP text(255), Comune text(255), Provincia text(255), Nazione text(255), DataOraConsegna text(255))"
+            qry = "create table FattureElettronicheCorpoSalvaDatiDDTDT (ID int auto_increment primary key, IDFattura int, IDFatt int, IDDDT int, IDPaese text(255), IDCodice text(255), CodiceFiscale text(255), Denominazione text(255), Nome text(255), Cognome text(255), Titolo text(255), CodEORI text(255), NumLicenzaGuida text(255), MezzoTrasporto text(255), CausaleTrasporto text(255), Numcolli text(255), Descriz text(255), PesoUM text(255), PesoLordo text(255), PesoNetto text(255), DataOraRitiro text(255), DataInizioTrasporto text(255), Resa text(255), Indirizzo text(255), Civico text(255), CAP text(255), Comune text(255), Provincia text(255), Nazione text(255), DataOraConsegna text(255))"
             Dim cmd As MySqlCommand = New MySqlCommand(qry, sqlConnection1)
             Dim Adp As MySqlDataAdapter = cmd.ExecuteScalar
             If sqlConnection1.State = ConnectionState.Open Then sqlConnection1.Close()
@@ -513,7 +514,7 @@ Partial Public Class Principale
             If sqlConnection1.State = ConnectionState.Open Then sqlConnection1.Close()
         Catch ex As Exception
             If sqlConnection1.State = ConnectionState.Closed Then sqlConnection1.Open()
-            qry = "create table FattureElettronicheCorpoSalvaDatiDDTFP (ID counter primary key, IDFattura int, IDFatt int, Numero text(255), Data text(255))"
+            qry = "create table FattureElettronicheCorpoSalvaDatiDDTFP (ID int auto_increment primary key, IDFattura int, IDFatt int, Numero text(255), Data text(255))"
             Dim cmd As MySqlCommand = New MySqlCommand(qry, sqlConnection1)
             Dim Adp As MySqlDataAdapter = cmd.ExecuteScalar
             If sqlConnection1.State = ConnectionState.Open Then sqlConnection1.Close()
@@ -531,7 +532,7 @@ Partial Public Class Principale
             If sqlConnection1.State = ConnectionState.Closed Then sqlConnection1.Open()
             ' Column names here, OmportoPagamento included, are the exact names that queries on
             ' this table must use.
-            qry = "create table FattureElettronicheCorpoSalvaDatiPagamento (ID counter primary key, IDFattura int, IDFatt int, CondizioniPagamento text(255), Beneficiario text(255), ModalitaPagamento text(255), DataRifTerminiPagamento text(255), GiorniTerminiPagamento text(255), DataScadenzaPagamento text(255), OmportoPagamento text(255), CodUfficioPostale text(255), CognomeQuietanza text(255), NomeQuietanza text(255), CFQuietanza text(255), TitoloQuietanza text(255), IstitutoFinanziario text(255), IBAN text(255), ABI text(255), CAB text(255), BIC text(255), ScontoPagamentoAnticipato text(255), DataLimitePagamentoAnticipato text(255), PenalitaPagamentoRitardato text(255), DataDecorrenzaPenale text(255), CodicePagamento text(255))"
+            qry = "create table FattureElettronicheCorpoSalvaDatiPagamento (ID int auto_increment primary key, IDFattura int, IDFatt int, CondizioniPagamento text(255), Beneficiario text(255), ModalitaPagamento text(255), DataRifTerminiPagamento text(255), GiorniTerminiPagamento text(255), DataScadenzaPagamento text(255), OmportoPagamento text(255), CodUfficioPostale text(255), CognomeQuietanza text(255), NomeQuietanza text(255), CFQuietanza text(255), TitoloQuietanza text(255), IstitutoFinanziario text(255), IBAN text(255), ABI text(255), CAB text(255), BIC text(255), ScontoPagamentoAnticipato text(255), DataLimitePagamentoAnticipato text(255), PenalitaPagamentoRitardato text(255), DataDecorrenzaPenale text(255), CodicePagamento text(255))"
             Dim cmd As MySqlCommand = New MySqlCommand(qry, sqlConnection1)
             Dim Adp As MySqlDataAdapter = cmd.ExecuteScalar
             If sqlConnection1.State = ConnectionState.Open Then sqlConnection1.Close()
@@ -549,12 +550,15 @@ Partial Public Class Principale
             If sqlConnection1.State = ConnectionState.Closed Then sqlConnection1.Open()
             ' There is no space between the table name and the opening parenthesis; MySQL accepts
             ' this form just as it does the spaced form used elsewhere.
-            qry = "create table FattureElettronicheCorpoSalvaAllegati(ID counter primary key, IDFattura int, IDFatt int, Allegato memo, NomeAllegato text(255), AlgoritmoDiCompressione text(255), FormatoAllegato text(255), DescrizioneAllegato text(255))"
+            qry = "create table FattureElettronicheCorpoSalvaAllegati(ID int auto_increment primary key, IDFattura int, IDFatt int, Allegato longtext, NomeAllegato text(255), AlgoritmoDiCompressione text(255), FormatoAllegato text(255), DescrizioneAllegato text(255))"
             Dim cmd As MySqlCommand = New MySqlCommand(qry, sqlConnection1)
             Dim Adp As MySqlDataAdapter = cmd.ExecuteScalar
             ' This is the last block. If no Open or CREATE inside a Catch has failed, the method
             ' returns normally with the connection closed.
             If sqlConnection1.State = ConnectionState.Open Then sqlConnection1.Close()
+        End Try
+        Finally
+            sqlConnection1.Dispose()
         End Try
 
     End Sub
