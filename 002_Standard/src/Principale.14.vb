@@ -41,6 +41,8 @@ Partial Public Class Principale
             Data3 = comand.ExecuteScalar()
 
             If conn.State = ConnectionState.Open Then conn.Close()
+        Finally
+            If conn.State = ConnectionState.Open Then conn.Close()
         End Try
 
         Try
@@ -55,6 +57,7 @@ Partial Public Class Principale
             rd.Close()
             If conn.State = ConnectionState.Open Then conn.Close()
         Catch excp As Exception
+            If conn.State = ConnectionState.Open Then conn.Close()
             If conn.State = ConnectionState.Closed Then conn.Open() '****solo se è chiusa apro connessione al database
 
             strsql = "INSERT INTO TORVALIOOpzioni (Descrizione,Stato1,Stato2,Stato3,Valore1,Valore2,Valore3,Valore4,Data1,Data2,Data3,Note1) VALUES ('" & "AutoCodIntEst" & "','" & "SI" & "','" & "" & "','" & "" & "'," & 0 & "," & 0 & ",'" & "0" & "','" & "0" & "','" & Date.Today.Date.ToString & "','" & Date.Today.Date.ToString & "','" & Date.Today.Date.ToString & "','" & " " & "')"
@@ -77,6 +80,7 @@ Partial Public Class Principale
             rd.Close()
             If conn.State = ConnectionState.Open Then conn.Close()
         Catch excp As Exception
+            If conn.State = ConnectionState.Open Then conn.Close()
             If conn.State = ConnectionState.Closed Then conn.Open() '****solo se è chiusa apro connessione al database
 
             strsql = "INSERT INTO TORVALIOOpzioni (Descrizione,Stato1,Stato2,Stato3,Valore1,Valore2,Valore3,Valore4,Data1,Data2,Data3,Note1) VALUES ('" & "PrecedenzaListini" & "','" & "SI" & "','" & "" & "','" & "" & "'," & 0 & "," & 0 & ",'" & "0" & "','" & "0" & "','" & Date.Today.Date.ToString & "','" & Date.Today.Date.ToString & "','" & Date.Today.Date.ToString & "','" & " " & "')"
@@ -99,6 +103,7 @@ Partial Public Class Principale
             rd.Close()
             If conn.State = ConnectionState.Open Then conn.Close()
         Catch excp As Exception
+            If conn.State = ConnectionState.Open Then conn.Close()
             If conn.State = ConnectionState.Closed Then conn.Open() '****solo se è chiusa apro connessione al database
 
             strsql = "INSERT INTO TORVALIOOpzioni (Descrizione,Stato1,Stato2,Stato3,Valore1,Valore2,Valore3,Valore4,Data1,Data2,Data3,Note1) VALUES ('" & "MarchioCE" & "','" & "SI" & "','" & "" & "','" & "" & "'," & 0 & "," & 0 & ",'" & "0" & "','" & "0" & "','" & Date.Today.Date.ToString & "','" & Date.Today.Date.ToString & "','" & Date.Today.Date.ToString & "','" & " " & "')"
@@ -121,6 +126,7 @@ Partial Public Class Principale
             rd.Close()
             If conn.State = ConnectionState.Open Then conn.Close()
         Catch excp As Exception
+            If conn.State = ConnectionState.Open Then conn.Close()
             If conn.State = ConnectionState.Closed Then conn.Open() '****solo se è chiusa apro connessione al database
 
             strsql = "INSERT INTO TORVALIOOpzioni (Descrizione,Stato1,Stato2,Stato3,Valore1,Valore2,Valore3,Valore4,Data1,Data2,Data3,Note1) VALUES ('" & "Audio" & "','" & "SI" & "','" & "" & "','" & "" & "'," & 0 & "," & 0 & ",'" & "0" & "','" & "0" & "','" & Date.Today.Date.ToString & "','" & Date.Today.Date.ToString & "','" & Date.Today.Date.ToString & "','" & " " & "')"
@@ -144,6 +150,7 @@ Partial Public Class Principale
             rd.Close()
             If conn.State = ConnectionState.Open Then conn.Close()
         Catch excp As Exception
+            If conn.State = ConnectionState.Open Then conn.Close()
             If conn.State = ConnectionState.Closed Then conn.Open() '****solo se è chiusa apro connessione al database
 
             strsql = "INSERT INTO TORVALIOOpzioni (Descrizione,Stato1,Stato2,Stato3,Valore1,Valore2,Valore3,Valore4,Data1,Data2,Data3,Note1) VALUES ('" & "Magazzino Principale" & "','" & "" & "','" & "" & "','" & "" & "'," & 1 & "," & 0 & ",'" & "0" & "','" & "0" & "','" & Date.Today.Date.ToString & "','" & Date.Today.Date.ToString & "','" & Date.Today.Date.ToString & "','" & " " & "')"
@@ -167,6 +174,7 @@ Partial Public Class Principale
             rd.Close()
             If conn.State = ConnectionState.Open Then conn.Close()
         Catch excp As Exception
+            If conn.State = ConnectionState.Open Then conn.Close()
             If conn.State = ConnectionState.Closed Then conn.Open() '****solo se è chiusa apro connessione al database
 
             strsql = "INSERT INTO TORVALIOOpzioni (Descrizione,Stato1,Stato2,Stato3,Valore1,Valore2,Valore3,Valore4,Data1,Data2,Data3,Note1) VALUES ('" & "Password Singolo Account" & "','" & "NO" & "','" & "" & "','" & "" & "'," & 0 & "," & 0 & ",'" & "0" & "','" & "0" & "','" & Date.Today.Date.ToString & "','" & Date.Today.Date.ToString & "','" & Date.Today.Date.ToString & "','" & " " & "')"
@@ -190,6 +198,7 @@ Partial Public Class Principale
             rd.Close()
             If conn.State = ConnectionState.Open Then conn.Close()
         Catch excp As Exception
+            If conn.State = ConnectionState.Open Then conn.Close()
             If conn.State = ConnectionState.Closed Then conn.Open() '****solo se è chiusa apro connessione al database
 
             strsql = "INSERT INTO TORVALIOOpzioni (Descrizione,Stato1,Stato2,Stato3,Valore1,Valore2,Valore3,Valore4,Data1,Data2,Data3,Note1) VALUES ('" & "MenuOculista" & "','" & "Ottica" & "','" & "" & "','" & "" & "'," & 0 & "," & 0 & ",'" & "0" & "','" & "0" & "','" & Date.Today.Date.ToString & "','" & Date.Today.Date.ToString & "','" & Date.Today.Date.ToString & "','" & " " & "')"
