@@ -53,8 +53,8 @@ Partial Public Class Principale
                 DataOdierna = DataInstallazione
             End If
             Dim DataDiConfronto As Date
-            ' The string is converted to Date under the current culture.
-            DataDiConfronto = "20/03/2013"
+            ' The cutoff is built from its year, month and day, independent of the current culture.
+            DataDiConfronto = New Date(2013, 3, 20)
 
             ' Installs dated after the cutoff get an empty PassList, and installs on or before it
             ' get the fixed value. For example, an install dated 20/03/2013 itself is not greater,
@@ -176,6 +176,7 @@ Partial Public Class Principale
             End If
             If connessione.State = ConnectionState.Open Then connessione.Close()
         Catch ex As Exception
+            If connessione.State = ConnectionState.Open Then connessione.Close()
         End Try
     End Sub
 
@@ -199,6 +200,7 @@ Partial Public Class Principale
             Dim sqlcomando As String = "create table IvaPreventivi (ID INTEGER NOT NULL AUTO_INCREMENT primary key, IDFattura int,IVA1 int,IVA2 int,IVA3 int,IVA4 int)"
             Dim comando1 As New MySqlCommand(sqlcomando, connessione)
             Dim dataread1 As MySqlDataAdapter = comando1.ExecuteScalar
+            Try
             sqlcomando = "SELECT count(*) FROM Preventivi"
             Dim comando2 As New MySqlCommand(sqlcomando, connessione)
             Dim Lettore As MySqlDataReader = comando2.ExecuteReader()
@@ -218,10 +220,10 @@ Partial Public Class Principale
                 For k As Integer = 0 To (i - 1)
                     Lettore1.Read()
                     Dim DataScontrino As Date
-                    ' Builds the date day-first from Giorno, Mese and Anno, converted under the
-                    ' current culture in the same way as the cutoff string.
-                    DataScontrino = Lettore1.Item(1) & "/" & Lettore1.Item(2) & "/" & Lettore1.Item(3)
-                    Dim DataNuovaIVA As Object = "17/09/2011"
+                    ' Builds the date from Giorno, Mese and Anno as numbers, independent of the
+                    ' current culture in the same way as the cutoff.
+                    DataScontrino = New Date(CInt(Lettore1.Item(3)), CInt(Lettore1.Item(2)), CInt(Lettore1.Item(1)))
+                    Dim DataNuovaIVA As Object = New Date(2011, 9, 17)
                     ' DataNuovaIVA is an Object, so this comparison is late-bound. Documents dated
                     ' before 17/09/2011 get a top rate of 20, and that day or later gets 21. For
                     ' example, a quote from 16/9/2011 gives (ID,0,4,10,20), and one from 17/9/2011
@@ -239,6 +241,14 @@ Partial Public Class Principale
                 connessione2.Close()
                 Lettore1.Close()
             End If
+            Catch exRiempimento As Exception
+                If connessione.State = ConnectionState.Open Then connessione.Close()
+                connessione.Open()
+                Dim comando5 As New MySqlCommand("drop table IvaPreventivi", connessione)
+                comando5.ExecuteNonQuery()
+                connessione.Close()
+                Throw
+            End Try
             If connessione.State = ConnectionState.Open Then connessione.Close()
         End Try
     End Sub
@@ -263,6 +273,7 @@ Partial Public Class Principale
             Dim sqlcomando As String = "create table IvaOrdinazioni (ID INTEGER NOT NULL AUTO_INCREMENT primary key, IDFattura int,IVA1 int,IVA2 int,IVA3 int,IVA4 int)"
             Dim comando1 As New MySqlCommand(sqlcomando, connessione)
             Dim dataread1 As MySqlDataAdapter = comando1.ExecuteScalar
+            Try
             sqlcomando = "SELECT count(*) FROM Ordinazioni"
             Dim comando2 As New MySqlCommand(sqlcomando, connessione)
             Dim Lettore As MySqlDataReader = comando2.ExecuteReader()
@@ -280,8 +291,8 @@ Partial Public Class Principale
                 For k As Integer = 0 To (i - 1)
                     Lettore1.Read()
                     Dim DataScontrino As Date
-                    DataScontrino = Lettore1.Item(1) & "/" & Lettore1.Item(2) & "/" & Lettore1.Item(3)
-                    Dim DataNuovaIVA As Object = "17/09/2011"
+                    DataScontrino = New Date(CInt(Lettore1.Item(3)), CInt(Lettore1.Item(2)), CInt(Lettore1.Item(1)))
+                    Dim DataNuovaIVA As Object = New Date(2011, 9, 17)
                     ' Orders dated before 17/09/2011 get a top rate of 20, and later orders get
                     ' 21.
                     If DataScontrino < DataNuovaIVA Then
@@ -295,6 +306,14 @@ Partial Public Class Principale
                 connessione2.Close()
                 Lettore1.Close()
             End If
+            Catch exRiempimento As Exception
+                If connessione.State = ConnectionState.Open Then connessione.Close()
+                connessione.Open()
+                Dim comando5 As New MySqlCommand("drop table IvaOrdinazioni", connessione)
+                comando5.ExecuteNonQuery()
+                connessione.Close()
+                Throw
+            End Try
             If connessione.State = ConnectionState.Open Then connessione.Close()
         End Try
     End Sub
@@ -319,6 +338,7 @@ Partial Public Class Principale
             Dim sqlcomando As String = "create table IvaRicFisc (ID INTEGER NOT NULL AUTO_INCREMENT primary key, IDFattura int,IVA1 int,IVA2 int,IVA3 int,IVA4 int)"
             Dim comando1 As New MySqlCommand(sqlcomando, connessione)
             Dim dataread1 As MySqlDataAdapter = comando1.ExecuteScalar
+            Try
             sqlcomando = "SELECT count(*) FROM RicevuteFiscali"
             Dim comando2 As New MySqlCommand(sqlcomando, connessione)
             Dim Lettore As MySqlDataReader = comando2.ExecuteReader()
@@ -336,8 +356,8 @@ Partial Public Class Principale
                 For k As Integer = 0 To (i - 1)
                     Lettore1.Read()
                     Dim DataScontrino As Date
-                    DataScontrino = Lettore1.Item(1) & "/" & Lettore1.Item(2) & "/" & Lettore1.Item(3)
-                    Dim DataNuovaIVA As Object = "17/09/2011"
+                    DataScontrino = New Date(CInt(Lettore1.Item(3)), CInt(Lettore1.Item(2)), CInt(Lettore1.Item(1)))
+                    Dim DataNuovaIVA As Object = New Date(2011, 9, 17)
                     ' Receipts dated before 17/09/2011 get a top rate of 20, and later receipts
                     ' get 21.
                     If DataScontrino < DataNuovaIVA Then
@@ -351,6 +371,14 @@ Partial Public Class Principale
                 connessione2.Close()
                 Lettore1.Close()
             End If
+            Catch exRiempimento As Exception
+                If connessione.State = ConnectionState.Open Then connessione.Close()
+                connessione.Open()
+                Dim comando5 As New MySqlCommand("drop table IvaRicFisc", connessione)
+                comando5.ExecuteNonQuery()
+                connessione.Close()
+                Throw
+            End Try
             If connessione.State = ConnectionState.Open Then connessione.Close()
         End Try
     End Sub
