@@ -87,7 +87,7 @@ Partial Public Class Principale
         End Try
     End Sub
     ''' <summary>
-    ''' This moves the stored update address from one fixed value to another. The empty Catch makes
+    ''' This moves the stored update address from one fixed value to another. The Catch makes
     ''' it a silent no-op when TABAGG is absent or unreadable.
     ''' </summary>
     Private Sub TabAGGxyz()
@@ -120,6 +120,9 @@ Partial Public Class Principale
                 mydb.Close()
             End If
         Catch ex As Exception
+            If mydb.State = ConnectionState.Open Then
+                mydb.Close()
+            End If
         End Try
     End Sub
     Private Sub TabAGG()
@@ -234,7 +237,7 @@ Partial Public Class Principale
                 mydb.Open()
             End If
 
-            c = "alter table FattureR add column NumeroRBis text 255"
+            c = "alter table FattureR add column NumeroRBis text(255)"
 
             Dim mycomdc As New OleDbCommand(c, mydb)
             Dim mydadfgp As OleDbDataAdapter = mycomdc.ExecuteScalar()
