@@ -72,24 +72,26 @@ Partial Public Class Principale
                 testo = "SELECT ID,Giorno,Mese,Anno FROM FattureR"
                 dbcomm = New MySqlCommand(testo, dbconn)
                 dbread = dbcomm.ExecuteReader()
+                Dim tabella As New DataTable()
+                tabella.Load(dbread)
+                dbread.Close()
                 ' Righe comes from the count taken just before, so the loop reads exactly one row
                 ' per existing invoice and backfills a rate row for each.
                 For q = 0 To Righe - 1 Step 1
-                    dbread.Read()
-                    ' The date is rebuilt as Giorno/Mese/Anno and parsed by CDate using the
-                    ' current culture's date order.
-                    Dim data As Date = CDate(dbread.Item(1) & "/" & dbread.Item(2) & "/" & dbread.Item(3))
+                    Dim riga As DataRow = tabella.Rows(q)
+                    ' The date is built from Giorno, Mese and Anno.
+                    Dim data As Date = DateSerial(CInt(riga(3)), CInt(riga(2)), CInt(riga(1)))
                     ' The fourth rate is the only one that depends on the date. Invoices dated
                     ' before this day get 20, and those dated on or after it get 21. For example,
                     ' 16/09/2011 gives 20 and 17/09/2011 gives 21.
-                    Dim cambioIVA As Object = "17/09/2011"
+                    Dim cambioIVA As Object = New Date(2011, 9, 17)
                     If data < cambioIVA Then
                         testo = ("INSERT INTO IvaFattureR (IDFattura,IVA1,IVA2,IVA3,IVA4) VALUES (@IDFattura,0,4,10,20)")
                     Else
                         testo = ("INSERT INTO IvaFattureR (IDFattura,IVA1,IVA2,IVA3,IVA4) VALUES (@IDFattura,0,4,10,21)")
                     End If
                     Forni = New MySqlCommand(testo, dbconn)
-                    Forni.Parameters.AddWithValue("@IDFattura", dbread.Item(0))
+                    Forni.Parameters.AddWithValue("@IDFattura", riga(0))
                     dbadaptcontr = Forni.ExecuteScalar()
                 Next
                 dbread.Close()
@@ -100,6 +102,8 @@ Partial Public Class Principale
                 dbconn.Close()
             End If
 
+        Finally
+            dbconn.Close()
         End Try
     End Sub
     Private Sub iTabIvaFatture()
@@ -166,10 +170,13 @@ Partial Public Class Principale
                 testo = "SELECT ID,Giorno,Mese,Anno FROM Fatture"
                 dbcomm = New MySqlCommand(testo, dbconn)
                 dbread = dbcomm.ExecuteReader()
+                Dim tabella As New DataTable()
+                tabella.Load(dbread)
+                dbread.Close()
                 For q = 0 To Righe - 1 Step 1
-                    dbread.Read()
-                    Dim data As Date = CDate(dbread.Item(1) & "/" & dbread.Item(2) & "/" & dbread.Item(3))
-                    Dim cambioIVA As Object = "17/09/2011"
+                    Dim riga As DataRow = tabella.Rows(q)
+                    Dim data As Date = DateSerial(CInt(riga(3)), CInt(riga(2)), CInt(riga(1)))
+                    Dim cambioIVA As Object = New Date(2011, 9, 17)
                     ' Same cut-off date and rates as the received-invoice backfill in
                     ' iTabIvaFattureR. Keep the two in step.
                     If data < cambioIVA Then
@@ -181,7 +188,7 @@ Partial Public Class Principale
                     
 
                     Forni = New MySqlCommand(testo, dbconn)
-                    Forni.Parameters.AddWithValue("@IDFattura", dbread.Item(0))
+                    Forni.Parameters.AddWithValue("@IDFattura", riga(0))
                     dbadaptcontr = Forni.ExecuteScalar()
                 Next
                 dbread.Close()
@@ -369,18 +376,21 @@ Partial Public Class Principale
             dbread.Close()
             If Righe > 0 Then
 
-                ' Rows are read newest ID first, so for each Merce value the first row read is
-                ' kept and the older duplicates are deleted. For example, with rows (ID 3, 'A')
-                ' and (ID 7, 'A'), ID 7 is read first and deletes ID 3.
-                testo = "SELECT Distinct(Merce),ID FROM Materiale ORDER BY ID DESC"
+                ' Each Merce value is read once with its newest ID, so that row is kept and the
+                ' older duplicates are deleted. For example, with rows (ID 3, 'A')
+                ' and (ID 7, 'A'), ID 7 is read and deletes ID 3.
+                testo = "SELECT Merce,MAX(ID) FROM Materiale GROUP BY Merce ORDER BY MAX(ID) DESC"
                 dbcomm = New MySqlCommand(testo, dbconn)
                 dbread = dbcomm.ExecuteReader()
-                For q = 0 To Righe - 1 Step 1
-                    dbread.Read()
+                Dim tabella As New DataTable()
+                tabella.Load(dbread)
+                dbread.Close()
+                For q = 0 To tabella.Rows.Count - 1 Step 1
+                    Dim riga As DataRow = tabella.Rows(q)
                     testo = "DELETE FROM Materiale WHERE Merce=@Merce AND ID<>@ID"
                     Forni = New MySqlCommand(testo, dbconn)
-                    Forni.Parameters.AddWithValue("@Merce", dbread.Item(0))
-                    Forni.Parameters.AddWithValue("@ID", dbread.Item(1))
+                    Forni.Parameters.AddWithValue("@Merce", riga(0))
+                    Forni.Parameters.AddWithValue("@ID", riga(1))
                     dbadapt = Forni.ExecuteScalar()
                 Next
                 dbread.Close()
