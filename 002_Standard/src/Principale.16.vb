@@ -507,6 +507,9 @@ Partial Public Class Principale
 err_ControlloSfondo:
 
         If Err.Number <> 0 Then
+            If objConnection.State = ConnectionState.Open Then
+                objConnection.Close()
+            End If
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString() & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim path As String = Application.StartupPath & "\Error.log"
             ' The date and time parts are not zero-padded. For example, 9 minutes past 14 is
@@ -638,7 +641,7 @@ err_ControlloSfondo:
                 Conn.Open()
             End If
             Dim sql As String
-            sql = "create table BAdvisor (ID counter primary key,Bsso text(255),BTot text(255),Bica text(255),Bino text(255),Boni text(255),Bita text(255),Brio text(255),Bunt text(255),Bnet text(255))"
+            sql = "create table BAdvisor (ID int NOT NULL AUTO_INCREMENT primary key,Bsso text(255),BTot text(255),Bica text(255),Bino text(255),Boni text(255),Bita text(255),Brio text(255),Bunt text(255),Bnet text(255))"
             Dim cmd As New MySqlCommand(sql, Conn)
             Dim ris As MySqlDataAdapter = CType(cmd.ExecuteScalar, MySqlDataAdapter)
 
@@ -651,6 +654,8 @@ err_ControlloSfondo:
             If Conn.State = ConnectionState.Open Then
                 Conn.Close()
             End If
+        Finally
+            Conn.Dispose()
         End Try
     End Sub
 #Region "AGGIORNAMENTI DI ARCHIVIO MySQL"
@@ -857,6 +862,8 @@ err_ControlloSfondo:
                 Conn.Close()
             End If
             Return True
+        Finally
+            Conn.Dispose()
         End Try
     End Function
 
@@ -889,6 +896,8 @@ err_ControlloSfondo:
             If Conn.State = ConnectionState.Open Then
                 Conn.Close()
             End If
+        Finally
+            Conn.Dispose()
         End Try
     End Sub
 
