@@ -45,6 +45,10 @@ Partial Public Class Principale
             If MyConn1.State = ConnectionState.Open Then
                 MyConn1.Close()
             End If
+        Finally
+            If MyConn1.State = ConnectionState.Open Then
+                MyConn1.Close()
+            End If
         End Try
 
         Try
@@ -57,6 +61,9 @@ Partial Public Class Principale
             myRd1.Read()
             MyA = myRd1.Item(0)
             myRd1.Close()
+            If Convert.ToInt64(MyA) = 0 Then
+                Throw New Exception()
+            End If
             If MyConn1.State = ConnectionState.Open Then
                 MyConn1.Close()
             End If
@@ -194,6 +201,9 @@ Partial Public Class Principale
                 Dim conta As Integer
                 Dim IDD As Integer
                 conta = 0
+                Dim MyConn2 As MySqlConnection
+                MyConn2 = New MySqlConnection("Data Source=" & Me.TextBoxiIndirizzo.Text & ";Database=" & Me.TextBoxiDatabase.Text & ";User=" & Me.TextBoxiUser.Text & ";Password=" & Me.TextBoxiPassword.Text & ";Connect Timeout=30;")
+                MyConn2.Open()
                 Do Until conta > CC - 1
                     myRd00.Read()
                     IDD = myRd00.Item(0)
@@ -217,11 +227,12 @@ Partial Public Class Principale
                     Sql = "UPDATE Utente SET [Password]=@Password WHERE ID = " & IDD
                     Dim myCmd01 As MySqlCommand
                     Dim myRd01 As MySqlDataAdapter
-                    myCmd01 = New MySqlCommand(Sql, MyConn1)
+                    myCmd01 = New MySqlCommand(Sql, MyConn2)
                     myCmd01.Parameters.AddWithValue("@Password", T1)
                     myRd01 = myCmd01.ExecuteScalar()
                     conta = conta + 1
                 Loop
+                MyConn2.Close()
                 myRd00.Close()
             End If
             Dim MyCmd3 As MySqlCommand
@@ -380,6 +391,9 @@ Partial Public Class Principale
                 MyConn1.Close()
             End If
         Catch MyEx1 As Exception
+            If MyConn1.State = ConnectionState.Open Then
+                MyConn1.Close()
+            End If
         End Try
     End Sub
 #End Region
