@@ -25,11 +25,13 @@ Partial Public Class Principale
             ' The connection stays open if the query failed after opening. If opening itself
             ' failed, this open throws again and leaves the method.
             If myConn.State = ConnectionState.Closed Then myConn.Open()
-            Dim stringa As String = "create table DateListini (ID Counter primary key, Listino text(255),Data text(255),UserNameListino text(255),PasswordListino text(255))"
+            Dim stringa As String = "create table DateListini (ID INT AUTO_INCREMENT primary key, Listino text(255),Data text(255),UserNameListino text(255),PasswordListino text(255))"
             Dim comando As New MySql.Data.MySqlClient.MySqlCommand(stringa, myConn)
             Dim Da As MySql.Data.MySqlClient.MySqlDataAdapter = CType(comando.ExecuteScalar, MySql.Data.MySqlClient.MySqlDataAdapter)
 
             If myConn.State = ConnectionState.Open Then myConn.Close()
+        Finally
+            myConn.Dispose()
         End Try
     End Sub
 End Class
