@@ -6,9 +6,8 @@
 -- database (Principale.AggiornaDBINTERNET, the iTab... steps) creates with statements the server
 -- accepts. They are made when a station is switched to the remote server and at each start in
 -- that mode.
--- Shipped here instead: what the upgrade would add through statements the server refuses
--- (counter primary key, memo): the e-invoice tables of iTabFtPa, DateListini, BAdvisor (with the
--- row iTabBAdvisor inserts) and Manuale.
+-- Shipped here too, though the upgrade makes them as well: the e-invoice tables of iTabFtPa,
+-- DateListini, BAdvisor (with the row iTabBAdvisor inserts) and Manuale.
 -- Loading is repeatable: every table is created only when it is missing.
 
 CREATE TABLE IF NOT EXISTS `Anagrafica` (
