@@ -77,6 +77,10 @@ Partial Public Class Principale
             If ConnessioneMysql.State = ConnectionState.Open Then
                 ConnessioneMysql.Close()
             End If
+        Finally
+            If ConnessioneMysql.State = ConnectionState.Open Then
+                ConnessioneMysql.Close()
+            End If
         End Try
     End Sub
 
@@ -115,6 +119,10 @@ Partial Public Class Principale
             If ConnessioneMysql.State = ConnectionState.Open Then
                 ConnessioneMysql.Close()
             End If
+        Finally
+            If ConnessioneMysql.State = ConnectionState.Open Then
+                ConnessioneMysql.Close()
+            End If
         End Try
     End Sub
 
@@ -150,6 +158,10 @@ Partial Public Class Principale
             Comando = "INSERT INTO AggiornamentiV (ID,Numero) values (1,0)"
             ComandoMysql = New MySqlCommand(Comando, ConnessioneMysql)
             Ris = ComandoMysql.ExecuteScalar
+            If ConnessioneMysql.State = ConnectionState.Open Then
+                ConnessioneMysql.Close()
+            End If
+        Finally
             If ConnessioneMysql.State = ConnectionState.Open Then
                 ConnessioneMysql.Close()
             End If
@@ -194,6 +206,10 @@ Partial Public Class Principale
             If ConnessioneMysql.State = ConnectionState.Open Then
                 ConnessioneMysql.Close()
             End If
+        Finally
+            If ConnessioneMysql.State = ConnectionState.Open Then
+                ConnessioneMysql.Close()
+            End If
         End Try
     End Sub
 
@@ -230,6 +246,10 @@ Partial Public Class Principale
             End If
         Catch ex As Exception
 
+        Finally
+            If ConnessioneMysql.State = ConnectionState.Open Then
+                ConnessioneMysql.Close()
+            End If
         End Try
     End Sub
 
@@ -290,13 +310,12 @@ Partial Public Class Principale
                 Righe.Load(ReadDatabase)
                 ReadDatabase.Close()
                 ' Ris still holds the count read above, so the loop runs once per counted row.
+                Try
                 For Indice = 0 To (Ris - 1)
-                    ' Giorno, Mese and Anno are joined with slashes and parsed with the current
-                    ' culture. For example, 5, 3 and 2012 give "5/3/2012", read as 5 March on a
-                    ' day-first culture.
-                    Data = CType((Righe.Rows(Indice).Item(1) & "/" & Righe.Rows(Indice).Item(2) & "/" & Righe.Rows(Indice).Item(3)), Date)
-                    DataE = "17/09/2011"
-                    ' DataE is a String, and the late-bound comparison converts it to a Date.
+                    ' The date is built from Giorno, Mese and Anno. For example, 5, 3 and 2012
+                    ' give 5 March 2012.
+                    Data = DateSerial(CInt(Righe.Rows(Indice).Item(3)), CInt(Righe.Rows(Indice).Item(2)), CInt(Righe.Rows(Indice).Item(1)))
+                    DataE = New Date(2011, 9, 17)
                     ' Documents before the cutoff get 20 as the fourth rate and later ones 21. The
                     ' first three rates are always 0, 4 and 10.
                     If Data < DataE Then
@@ -307,7 +326,18 @@ Partial Public Class Principale
                     ComandoMysql = New MySqlCommand(Comando, ConnessioneMysql)
                     RisB = ComandoMysql.ExecuteScalar
                 Next Indice
+                Catch
+                    ' A partly filled table is removed so that the next start creates and fills it again.
+                    Comando = "DROP TABLE IvaPreventivi"
+                    ComandoMysql = New MySqlCommand(Comando, ConnessioneMysql)
+                    ComandoMysql.ExecuteNonQuery()
+                    Throw
+                End Try
             End If
+            If ConnessioneMysql.State = ConnectionState.Open Then
+                ConnessioneMysql.Close()
+            End If
+        Finally
             If ConnessioneMysql.State = ConnectionState.Open Then
                 ConnessioneMysql.Close()
             End If
@@ -366,8 +396,8 @@ Partial Public Class Principale
                 ReadDatabase.Close()
                 ' Here IDFattura holds the order's ID.
                 For Indice = 0 To (Ris - 1)
-                    Data = CType((Righe.Rows(Indice).Item(1) & "/" & Righe.Rows(Indice).Item(2) & "/" & Righe.Rows(Indice).Item(3)), Date)
-                    DataE = "17/09/2011"
+                    Data = DateSerial(CInt(Righe.Rows(Indice).Item(3)), CInt(Righe.Rows(Indice).Item(2)), CInt(Righe.Rows(Indice).Item(1)))
+                    DataE = New Date(2011, 9, 17)
                     If Data < DataE Then
                         Comando = "INSERT INTO IvaOrdinazioni (IDFattura,IVA1,IVA2,IVA3,IVA4) VALUES (" & Righe.Rows(Indice).Item(0) & ",0,4,10,20)"
                     Else
@@ -377,6 +407,10 @@ Partial Public Class Principale
                     RisB = ComandoMysql.ExecuteScalar
                 Next Indice
             End If
+            If ConnessioneMysql.State = ConnectionState.Open Then
+                ConnessioneMysql.Close()
+            End If
+        Finally
             If ConnessioneMysql.State = ConnectionState.Open Then
                 ConnessioneMysql.Close()
             End If
@@ -435,8 +469,8 @@ Partial Public Class Principale
                 ReadDatabase.Close()
                 ' Here IDFattura holds the receipt's ID.
                 For Indice = 0 To (Ris - 1)
-                    Data = CType((Righe.Rows(Indice).Item(1) & "/" & Righe.Rows(Indice).Item(2) & "/" & Righe.Rows(Indice).Item(3)), Date)
-                    DataE = "17/09/2011"
+                    Data = DateSerial(CInt(Righe.Rows(Indice).Item(3)), CInt(Righe.Rows(Indice).Item(2)), CInt(Righe.Rows(Indice).Item(1)))
+                    DataE = New Date(2011, 9, 17)
                     If Data < DataE Then
                         Comando = "INSERT INTO IvaRicFisc (IDFattura,IVA1,IVA2,IVA3,IVA4) VALUES (" & Righe.Rows(Indice).Item(0) & ",0,4,10,20)"
                     Else
@@ -446,6 +480,10 @@ Partial Public Class Principale
                     RisB = ComandoMysql.ExecuteScalar
                 Next Indice
             End If
+            If ConnessioneMysql.State = ConnectionState.Open Then
+                ConnessioneMysql.Close()
+            End If
+        Finally
             If ConnessioneMysql.State = ConnectionState.Open Then
                 ConnessioneMysql.Close()
             End If
