@@ -101,15 +101,17 @@ Partial Public Class Principale
         '*    Aggiornato al 22 Novembre 2011 alle ore 15:33                                          *
         '*                                                                                           *
         '*********************************************************************************************
-        Dim objConnection As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & _
+        Using objConnection As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & _
                                                    TextBox5.Text & ";Persist Security Info=False")
-        If objConnection.State = ConnectionState.Closed Then objConnection.Open()
-        Dim sqlRiga As String
-        sqlRiga = "INSERT INTO PrimaVolta (ver,Testo,Fatto) VALUES (" & Ver & ",?,0)"
-        Dim myCommand As New OleDbCommand(sqlRiga, objConnection)
-        myCommand.Parameters.AddWithValue("@Testo", If(TXT, ""))
-        myCommand.ExecuteNonQuery()
-        If objConnection.State = ConnectionState.Open Then objConnection.Close()
+            If objConnection.State = ConnectionState.Closed Then objConnection.Open()
+            Dim sqlRiga As String
+            sqlRiga = "INSERT INTO PrimaVolta (ver,Testo,Fatto) VALUES (" & Ver & ",?,0)"
+            Using myCommand As New OleDbCommand(sqlRiga, objConnection)
+                myCommand.Parameters.AddWithValue("@Testo", If(TXT, ""))
+                myCommand.ExecuteNonQuery()
+            End Using
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
+        End Using
 
     End Sub
 
@@ -414,16 +416,19 @@ ManageErrors:
         If objConnection.State = ConnectionState.Closed Then objConnection.Open()
         Dim SQL As Object
         Dim myCommand As OleDbCommand
-        Dim myReader As OleDbDataReader
+        Dim myReader As OleDbDataReader = Nothing
         Dim result As Integer
-        SQL = "SELECT count(*) " & _
-               "FROM AnagraficaDip"
-        myCommand = New OleDbCommand(SQL, objConnection)
-        myReader = myCommand.ExecuteReader()
-        myReader.Read()
-        result = myReader.Item(0)
-        myReader.Close()
-        If objConnection.State = ConnectionState.Open Then objConnection.Close()
+        Try
+            SQL = "SELECT count(*) " & _
+                   "FROM AnagraficaDip"
+            myCommand = New OleDbCommand(SQL, objConnection)
+            myReader = myCommand.ExecuteReader()
+            myReader.Read()
+            result = myReader.Item(0)
+        Finally
+            If myReader IsNot Nothing Then myReader.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
+        End Try
 
         If result > 0 Then
             TextBoxRinnovo.Text = "1"
