@@ -179,7 +179,7 @@ Partial Public Class Principale
         Dim CercaH As String = "Data1<" + ChrW(35) + (DateTime.Today.AddDays(1).Month & "/" & DateTime.Today.AddDays(1).Day & "/" & DateTime.Today.AddDays(1).Year) & ChrW(35)
         Dim CercaM1 As String = ("Ora1<" & DateTime.Now.AddHours(1).Hour)
         Dim CercaM2 As String = ("Min1<" & DateTime.Now.AddMinutes(1).Minute)
-        Dim CercaM3 As String = ("(Min1+(Ora1*60))<" & Int(DateTime.Now.AddMinutes(1).Minute) + Int(DateTime.Now.Hour) * 60)
+        Dim CercaM3 As String = ("(Min1+(Ora1*60))<" & Int(DateTime.Now.Minute) + 1 + Int(DateTime.Now.Hour) * 60)
 
         Dim CercaHa As String = "Data1>" + ChrW(35) + (DateTime.Today.AddDays(-1).Month & "/" & DateTime.Today.AddDays(-1).Day & "/" & DateTime.Today.AddDays(-1).Year) & ChrW(35)
         Dim CercaM1a As String = ("Ora1>" & DateTime.Now.AddHours(-1).Hour)
@@ -187,6 +187,7 @@ Partial Public Class Principale
         Dim CercaM3a As String = ("(Min1+(Ora1*60))>" & Int(DateTime.Now.AddMinutes(-1).Minute) + Int(DateTime.Now.Hour) * 60)
 
         Dim CercaI As String = "Data1>" + ChrW(35) + (DateTime.Today.Month & "/" & DateTime.Today.Day) & "/" & DateTime.Today.Year & ChrW(35)
+        Dim CercaG As String = "Data1<" + ChrW(35) + (DateTime.Today.Month & "/" & DateTime.Today.Day & "/" & DateTime.Today.Year) & ChrW(35)
 
         Dim strConnessione As String = ("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Application.StartupPath & "\Database.mdb;Persist Security Info=False")
         Dim Connessionecur4 As New OleDbConnection(strConnessione)
@@ -195,7 +196,7 @@ Partial Public Class Principale
             Connessionecur4.Open()
         End If
 
-        Dim a = "SELECT count(*) FROM Allarme WHERE (OK=1 AND ((" & CercaH & ") AND (" & CercaH & " AND " & CercaM3 & ")))"
+        Dim a = "SELECT count(*) FROM Allarme WHERE (OK=1 AND ((" & CercaG & ") OR (" & CercaH & " AND " & CercaM3 & ")))"
         Dim dbCmd = New OleDbCommand(a, Connessionecur4)
         Dim result As OleDbDataReader = dbCmd.ExecuteReader()
         result.Read()
@@ -229,6 +230,9 @@ Partial Public Class Principale
 
         Exit Sub
 errh:
+        If Connessionecur4 IsNot Nothing AndAlso Connessionecur4.State = ConnectionState.Open Then
+            Connessionecur4.Close()
+        End If
         If Err.Number <> 0 Then
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & Chr(13) & Chr(10) & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim filePathCat2 As String = Application.StartupPath & "\Error.log"
