@@ -59,22 +59,25 @@ Partial Public Class Principale
                 sql = "SELECT ID,Giorno,Mese,Anno FROM FattureR"
                 cmd = New MySqlCommand(sql, mySqlConn)
                 reader = cmd.ExecuteReader()
+                Dim righe As New DataTable
+                righe.Load(reader)
+                reader.Close()
+                Dim riga As DataTableReader = righe.CreateDataReader()
                 ' Exactly as many rows are read as the count above returned, so the count and the
                 ' row list must cover the same table with no filter.
                 For i As Integer = 0 To x - 1 Step 1
-                    reader.Read()
-                    ' The day, month and year are joined as "d/m/y" and turned into a Date by the
-                    ' current culture, and the cutoff string below is converted the same way when
-                    ' compared.
-                    Dim DataSql As Date = reader(1) & "/" & reader(2) & "/" & reader(3)
-                    Dim DataCambioIva As Object = "17/09/2011"
+                    riga.Read()
+                    ' The date is built from the day, month and year, and compared with the
+                    ' cutoff date below.
+                    Dim DataSql As Date = DateSerial(CInt(riga(3)), CInt(riga(2)), CInt(riga(1)))
+                    Dim DataCambioIva As Object = New Date(2011, 9, 17)
                     ' Invoices dated before the cutoff get 20 as the fourth rate, those on or
                     ' after it get 21. For example, 16/09/2011 stores 0,4,10,20 and 17/09/2011
                     ' stores 0,4,10,21.
                     If DataSql < DataCambioIva Then
-                        sql = "INSERT INTO IvaFattureR (IDFattura,IVA1,IVA2,IVA3,IVA4) VALUES (" & reader(0) & ",0,4,10,20)"
+                        sql = "INSERT INTO IvaFattureR (IDFattura,IVA1,IVA2,IVA3,IVA4) VALUES (" & riga(0) & ",0,4,10,20)"
                     Else
-                        sql = "INSERT INTO IvaFattureR (IDFattura,IVA1,IVA2,IVA3,IVA4) VALUES (" & reader(0) & ",0,4,10,21)"
+                        sql = "INSERT INTO IvaFattureR (IDFattura,IVA1,IVA2,IVA3,IVA4) VALUES (" & riga(0) & ",0,4,10,21)"
                     End If
                     cmd = New MySqlCommand(sql, mySqlConn)
                     dr = cmd.ExecuteScalar
@@ -82,6 +85,9 @@ Partial Public Class Principale
                 reader.Close()
             End If
             If mySqlConn.State = ConnectionState.Open Then mySqlConn.Close()
+        Finally
+            If reader IsNot Nothing Then reader.Close()
+            mySqlConn.Dispose()
         End Try
 
     End Sub
@@ -134,16 +140,20 @@ Partial Public Class Principale
                 sql = "SELECT ID,Giorno,Mese,Anno FROM Fatture"
                 cmd = New MySqlCommand(sql, mySqlConn)
                 reader = cmd.ExecuteReader()
+                Dim righe As New DataTable
+                righe.Load(reader)
+                reader.Close()
+                Dim riga As DataTableReader = righe.CreateDataReader()
                 For i As Integer = 0 To x - 1 Step 1
-                    reader.Read()
-                    Dim DataSql As Date = reader(1) & "/" & reader(2) & "/" & reader(3)
-                    Dim DataCambioIva As Object = "17/09/2011"
+                    riga.Read()
+                    Dim DataSql As Date = DateSerial(CInt(riga(3)), CInt(riga(2)), CInt(riga(1)))
+                    Dim DataCambioIva As Object = New Date(2011, 9, 17)
                     ' Same rule as for FattureR: before the cutoff the fourth rate is 20, from the
                     ' cutoff on it is 21, and the first three are always 0, 4 and 10.
                     If DataSql < DataCambioIva Then
-                        sql = "INSERT INTO IvaFatture (IDFattura,IVA1,IVA2,IVA3,IVA4) VALUES (" & reader(0) & ",0,4,10,20)"
+                        sql = "INSERT INTO IvaFatture (IDFattura,IVA1,IVA2,IVA3,IVA4) VALUES (" & riga(0) & ",0,4,10,20)"
                     Else
-                        sql = "INSERT INTO IvaFatture (IDFattura,IVA1,IVA2,IVA3,IVA4) VALUES (" & reader(0) & ",0,4,10,21)"
+                        sql = "INSERT INTO IvaFatture (IDFattura,IVA1,IVA2,IVA3,IVA4) VALUES (" & riga(0) & ",0,4,10,21)"
                     End If
                     cmd = New MySqlCommand(sql, mySqlConn)
                     dr = cmd.ExecuteScalar
@@ -151,6 +161,8 @@ Partial Public Class Principale
                 reader.Close()
             End If
             If mySqlConn.State = ConnectionState.Open Then mySqlConn.Close()
+        Finally
+            mySqlConn.Dispose()
         End Try
 
     End Sub
@@ -183,6 +195,8 @@ Partial Public Class Principale
             cmd = New MySqlCommand(sql, mySqlConn)
             dr = cmd.ExecuteScalar
             If mySqlConn.State = ConnectionState.Open Then mySqlConn.Close()
+        Finally
+            mySqlConn.Dispose()
         End Try
     End Sub
 
@@ -213,6 +227,8 @@ Partial Public Class Principale
             cmd = New MySqlCommand(sql, mySqlConn)
             dr = cmd.ExecuteScalar
             If mySqlConn.State = ConnectionState.Open Then mySqlConn.Close()
+        Finally
+            mySqlConn.Dispose()
         End Try
     End Sub
 
@@ -252,6 +268,8 @@ Partial Public Class Principale
             dr1 = cmd.ExecuteScalar
 
             If mySqlConn.State = ConnectionState.Open Then mySqlConn.Close()
+        Finally
+            mySqlConn.Dispose()
         End Try
     End Sub
 
@@ -284,24 +302,27 @@ Partial Public Class Principale
             If mySqlConn.State = ConnectionState.Open Then mySqlConn.Close()
         Catch ex As Exception
             ' rimuovere eventuale duplicati di Merce cancella solo gli elementi ID minori
-            sql = "SELECT count(Merce) FROM Materiale"
+            sql = "SELECT count(DISTINCT Merce) FROM Materiale"
             cmd = New MySqlCommand(sql, mySqlConn)
             reader = cmd.ExecuteReader()
             reader.Read()
             x = reader(0)
             reader.Close()
             If x > 0 Then
-                ' Ordering by ID descending decides which copy of each Merce survives: the one
-                ' with the highest ID.
-                sql = "SELECT Distinct(Merce),ID FROM Materiale ORDER BY ID DESC"
+                ' MAX(ID) decides which copy of each Merce survives: the one with the highest ID.
+                sql = "SELECT Merce,MAX(ID) FROM Materiale WHERE Merce IS NOT NULL GROUP BY Merce ORDER BY MAX(ID) DESC"
                 cmd = New MySqlCommand(sql, mySqlConn)
                 reader = cmd.ExecuteReader()
+                Dim righe As New DataTable
+                righe.Load(reader)
+                reader.Close()
+                Dim riga As DataTableReader = righe.CreateDataReader()
                 For i As Integer = 0 To x - 1 Step 1
-                    reader.Read()
-                    ' Rows come in descending ID order, so the first row read for a Merce value
-                    ' has its highest ID, and this delete removes every other row with that Merce.
+                    riga.Read()
+                    ' Each Merce value is read once, with its highest ID, and this delete removes
+                    ' every other row with that Merce.
                     ' Merce is put in unquoted, so it must be numeric.
-                    sql = "DELETE FROM Materiale WHERE Merce=" + reader(0).ToString + " AND ID<>" + reader(1).ToString
+                    sql = "DELETE FROM Materiale WHERE Merce=" + riga(0).ToString + " AND ID<>" + riga(1).ToString
                     cmd = New MySqlCommand(sql, mySqlConn)
                     dr = cmd.ExecuteScalar
                 Next i
@@ -316,6 +337,8 @@ Partial Public Class Principale
             cmd = New MySqlCommand(sql, mySqlConn)
             dr = cmd.ExecuteScalar
             If mySqlConn.State = ConnectionState.Open Then mySqlConn.Close()
+        Finally
+            mySqlConn.Dispose()
         End Try
     End Sub
 
@@ -367,6 +390,8 @@ Partial Public Class Principale
                 dr1 = cmd.ExecuteScalar
             End If
             If mySqlConn.State = ConnectionState.Open Then mySqlConn.Close()
+        Finally
+            mySqlConn.Dispose()
         End Try
     End Sub
 
