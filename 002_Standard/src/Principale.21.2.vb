@@ -95,7 +95,10 @@ Partial Public Class Principale
             Dim dataReaderDatabaseDest2 As OleDbDataAdapter
             Query = "Alter Table Anagrafica Customer MODIFY Addr int"
             comDatabaseDest2 = New OleDbCommand(Query, objConnectionDEST)
-            dataReaderDatabaseDest2 = comDatabaseDest2.ExecuteScalar()
+            Try
+                dataReaderDatabaseDest2 = comDatabaseDest2.ExecuteScalar()
+            Catch ex As Exception
+            End Try
 
             If objConnectionDEST.State = ConnectionState.Open Then
                 objConnectionDEST.Close()
