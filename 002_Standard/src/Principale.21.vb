@@ -64,15 +64,15 @@ Partial Public Class Principale
             test2 = cmdX.ExecuteScalar
 
             If MsgBox("Vuoi che TORVALIO Ottica, ad ogni suo avvio, ti avvisi dei compleanni dei tuoi clienti?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
-                q = "INSERT INTO TORVALIOOpzioni (Descrizione,Stato1,Stato2,Stato3,Valore1,Valore2,Valore3,Valore4,Data1,Data2,Data3,Note1) VALUES ('AvvisoCompleanni','SI','','',0,0,'0','0','" + (Date.Today).Date.ToString + "','" + (Date.Today).Date.ToString + "','" + (Date.Today).Date.ToString + "',' ')"
+                q = "INSERT INTO TORVALIOOpzioni (Descrizione,Stato1,Stato2,Stato3,Valore1,Valore2,Valore3,Valore4,Data1,Data2,Data3,Note1) VALUES ('AvvisoCompleanni','SI','','',0,0,'0','0','" + Date.Today.ToString("yyyy-MM-dd", System.Globalization.CultureInfo.InvariantCulture) + "','" + Date.Today.ToString("yyyy-MM-dd", System.Globalization.CultureInfo.InvariantCulture) + "','" + Date.Today.ToString("yyyy-MM-dd", System.Globalization.CultureInfo.InvariantCulture) + "',' ')"
             Else
-                q = "INSERT INTO TORVALIOOpzioni (Descrizione,Stato1,Stato2,Stato3,Valore1,Valore2,Valore3,Valore4,Data1,Data2,Data3,Note1) VALUES ('AvvisoCompleanni','NO','','',0,0,'0','0','" + (Date.Today).Date.ToString + "','" + (Date.Today).Date.ToString + "','" + (Date.Today).Date.ToString + "',' ')"
+                q = "INSERT INTO TORVALIOOpzioni (Descrizione,Stato1,Stato2,Stato3,Valore1,Valore2,Valore3,Valore4,Data1,Data2,Data3,Note1) VALUES ('AvvisoCompleanni','NO','','',0,0,'0','0','" + Date.Today.ToString("yyyy-MM-dd", System.Globalization.CultureInfo.InvariantCulture) + "','" + Date.Today.ToString("yyyy-MM-dd", System.Globalization.CultureInfo.InvariantCulture) + "','" + Date.Today.ToString("yyyy-MM-dd", System.Globalization.CultureInfo.InvariantCulture) + "',' ')"
             End If
             Dim cmdX2 As New MySqlCommand(q, sqlConnection)
             Dim test2X2 As MySqlDataAdapter
             test2X2 = cmdX2.ExecuteScalar
 
-            q = "INSERT INTO TORVALIOOpzioni (Descrizione,Stato1,Stato2,Stato3,Valore1,Valore2,Valore3,Valore4,Data1,Data2,Data3,Note1) VALUES ('AutoSaveDB','Giorno','','',0,0,'0','0','" + (Date.Today).Date.ToString + "','" + (Date.Today).Date.ToString + "','" + (Date.Today).Date.ToString + "',' ')"
+            q = "INSERT INTO TORVALIOOpzioni (Descrizione,Stato1,Stato2,Stato3,Valore1,Valore2,Valore3,Valore4,Data1,Data2,Data3,Note1) VALUES ('AutoSaveDB','Giorno','','',0,0,'0','0','" + Date.Today.ToString("yyyy-MM-dd", System.Globalization.CultureInfo.InvariantCulture) + "','" + Date.Today.ToString("yyyy-MM-dd", System.Globalization.CultureInfo.InvariantCulture) + "','" + Date.Today.ToString("yyyy-MM-dd", System.Globalization.CultureInfo.InvariantCulture) + "',' ')"
             Dim cmdX3 As New MySqlCommand(q, sqlConnection)
             Dim test2X3 As MySqlDataAdapter
             test2X3 = cmdX3.ExecuteScalar
@@ -91,12 +91,17 @@ Partial Public Class Principale
             dr.Read()
             Dim tot As Object = dr.Item(0)
             dr.Close()
+            If CInt(tot) = 0 Then
+                q = "INSERT INTO TORVALIOOpzioni (Descrizione,Stato1,Stato2,Stato3,Valore1,Valore2,Valore3,Valore4,Data1,Data2,Data3,Note1) VALUES ('AutoCodIntEst','SI','','',0,0,'0','0','" + Date.Today.ToString("yyyy-MM-dd", System.Globalization.CultureInfo.InvariantCulture) + "','" + Date.Today.ToString("yyyy-MM-dd", System.Globalization.CultureInfo.InvariantCulture) + "','" + Date.Today.ToString("yyyy-MM-dd", System.Globalization.CultureInfo.InvariantCulture) + "',' ')"
+                Dim cmdX4 As New MySqlCommand(q, sqlConnection)
+                cmdX4.ExecuteNonQuery()
+            End If
             If sqlConnection.State = ConnectionState.Open Then sqlConnection.Close()
         Catch ex0 As Exception
             If sqlConnection.State = ConnectionState.Closed Then
                 sqlConnection.Open()
             End If
-            q = "INSERT INTO TORVALIOOpzioni (Descrizione,Stato1,Stato2,Stato3,Valore1,Valore2,Valore3,Valore4,Data1,Data2,Data3,Note1) VALUES ('AutoCodIntEst','SI','','',0,0,'0','0','" + (Date.Today).Date.ToString + "','" + (Date.Today).Date.ToString + "','" + (Date.Today).Date.ToString + "',' ')"
+            q = "INSERT INTO TORVALIOOpzioni (Descrizione,Stato1,Stato2,Stato3,Valore1,Valore2,Valore3,Valore4,Data1,Data2,Data3,Note1) VALUES ('AutoCodIntEst','SI','','',0,0,'0','0','" + Date.Today.ToString("yyyy-MM-dd", System.Globalization.CultureInfo.InvariantCulture) + "','" + Date.Today.ToString("yyyy-MM-dd", System.Globalization.CultureInfo.InvariantCulture) + "','" + Date.Today.ToString("yyyy-MM-dd", System.Globalization.CultureInfo.InvariantCulture) + "',' ')"
             Dim cmdX3 As New MySqlCommand(q, sqlConnection)
             Dim test2X3 As MySqlDataAdapter
             test2X3 = cmdX3.ExecuteScalar
@@ -310,7 +315,7 @@ Partial Public Class Principale
                 vM = "0" + vM
             End If
             Dim vA As String = (Date.Today.Year).ToString
-            Dim vDAT As String = vG + "/" + vM + "/" + vA
+            Dim vDAT As String = vA + "-" + vM + "-" + vG
 
             q = "INSERT INTO Allarme (ID,Data1,Descrizione) VALUES (0,'" & vDAT & "','Nessuna Nota')"
             Dim cmdX1 As New MySqlCommand(q, sqlConnection)
