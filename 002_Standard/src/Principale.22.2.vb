@@ -29,11 +29,11 @@ Partial Public Class Principale
             If MsgBox("Questa postazione è attualmente impostata come SERVER." & vbCr & "Si desidera modificarla in modalità CLIENT?", 4) = MsgBoxResult.Yes Then
                 OpenFileDialog1.InitialDirectory = "C:\"
                 OpenFileDialog1.Filter = "Text Files (*.mdb)|*.mdb"
-                OpenFileDialog1.ShowDialog()
+                Dim esito As System.Windows.Forms.DialogResult = OpenFileDialog1.ShowDialog()
                 ' Only a chosen file whose full path contains "Database" goes ahead, and the match
                 ' is case-sensitive. An empty file name fails this test and ends in the
                 ' "Operazione Annullata" message.
-                If OpenFileDialog1.CheckFileExists = True And OpenFileDialog1.FileName.Contains("Database") Then
+                If esito = System.Windows.Forms.DialogResult.OK And OpenFileDialog1.CheckFileExists = True And OpenFileDialog1.FileName.Contains("Database") Then
                     If MsgBox("ATTENZIONE !!!" & vbCr & "Si sta per impostare il percorso di rete del cliente." & vbCr & "PROCEDERE?", vbYesNo) = MsgBoxResult.Yes Then
                         Dim Ris As String = ""
                         TextBox5.Text = OpenFileDialog1.FileName
@@ -46,6 +46,35 @@ Partial Public Class Principale
                             Ris = Ris & Chr(Asc(OpenFileDialog1.FileName.Substring(i, 1)) + 3)
                         Next
 
+                        Dim DataInstall As Date
+                        Try
+                            If con.State = ConnectionState.Closed Then
+                                con.Open()
+                            End If
+
+                            ' The first row of Operazioni by ID, in the chosen database, is taken as
+                            ' that database's install date. This needs at least one row there, because
+                            ' the result of Read is not checked before dr4(0).
+                            strsql = "SELECT Data FROM Operazioni ORDER BY ID"
+                            Dim cmd4 = New OleDb.OleDbCommand(strsql, con)
+                            Dim dr4 As OleDbDataReader = cmd4.ExecuteReader
+                            dr4.Read()
+                            DataInstall = dr4(0)
+                            dr4.Close()
+                        Catch ex As Exception
+                            If con.State = ConnectionState.Open Then
+                                con.Close()
+                            End If
+                            If objConnection.State = ConnectionState.Open Then
+                                objConnection.Close()
+                            End If
+                            Throw
+                        End Try
+
+                        If con.State = ConnectionState.Open Then
+                            con.Close()
+                        End If
+
                         ' The ? placeholder is filled by position, so the single parameter goes
                         ' into Clan. CODICE is fixed to 'NET', which is what the count above looks
                         ' for.
@@ -53,24 +82,6 @@ Partial Public Class Principale
                         Dim Cmd3 = New OleDb.OleDbCommand(strsql, objConnection)
                         Cmd3.Parameters.AddWithValue("@Clan", Ris)
                         Dim Dar3 As OleDbDataAdapter = Cmd3.ExecuteScalar
-
-                        If con.State = ConnectionState.Closed Then
-                            con.Open()
-                        End If
-
-                        ' The first row of Operazioni by ID, in the chosen database, is taken as
-                        ' that database's install date. This needs at least one row there, because
-                        ' the result of Read is not checked before dr4(0).
-                        strsql = "SELECT Data FROM Operazioni ORDER BY ID"
-                        Dim cmd4 = New OleDb.OleDbCommand(strsql, con)
-                        Dim dr4 As OleDbDataReader = cmd4.ExecuteReader
-                        dr4.Read()
-                        Dim DataInstall As Date = dr4(0)
-                        dr4.Close()
-
-                        If con.State = ConnectionState.Open Then
-                            con.Close()
-                        End If
 
                         strsql = "SELECT Data FROM Operazioni ORDER BY ID"
                         Dim cmd5 = New OleDb.OleDbCommand(strsql, objConnection)
@@ -238,6 +249,7 @@ Partial Public Class Principale
 
                 For a2 = 0 To C - 1
                     sr.Read()
+                    sData = Nothing
 
                     Try
                         sData = sr(5)
@@ -268,7 +280,7 @@ Partial Public Class Principale
                         giorno = sData.Month
                         mese = sData.Day
 
-                        If oggi.Month = giorno And oggi.Day = mese Then
+                        If sData <> Nothing And oggi.Month = giorno And oggi.Day = mese Then
                             If (sr(1).ToString).TrimEnd(" ").Length > 0 Then
                                 Stringa = Stringa & "(" & sr(1).ToString & ")" & sr(2).ToString & " " & sr(3).ToString & "; "
                             Else
@@ -278,7 +290,7 @@ Partial Public Class Principale
                     End Try
                 Next
                 Stringa = Stringa & vbCr & "Tanti Auguri anche da TORVALIO!"
-                If Stringa.Length > 62 Then
+                If Stringa.EndsWith("; " & vbCr & "Tanti Auguri anche da TORVALIO!") Then
                     MsgBox(Stringa, vbInformation, "Avviso Compleanni")
                 End If
                 sr.Close()
@@ -295,8 +307,7 @@ Partial Public Class Principale
         End Try
     End Sub
     ''' <summary>
-    ''' Same check as compleanni, but against MySQL. It has no per-row Try, so one unreadable date
-    ''' ends the whole check silently.
+    ''' Same check as compleanni, but against MySQL. A row whose date cannot be read is skipped.
     ''' </summary>
     Private Sub icompleanni() 'Controllo compleanni
         ' Connection details come from the hidden TextBoxi fields.
@@ -337,25 +348,28 @@ Partial Public Class Principale
 
                 For a2 = 0 To C - 1
                     sr.Read()
-                    sData = sr(5)
-                    If DateTime.TryParse(sData.Month.ToString & "/" & sData.Day.ToString & "/" & sData.Year.ToString, ok) Then
-                        mese = sData.Month
-                        giorno = sData.Day
-                    Else
-                        giorno = sData.Month
-                        mese = sData.Day
-                    End If
-
-                    If oggi.Month = giorno And oggi.Day = mese Then
-                        If (sr(1).ToString).TrimEnd(" ").Length > 0 Then
-                            Stringa = Stringa & "(" & sr(1).ToString & ")" & sr(2).ToString & " " & sr(3).ToString & "; "
+                    Try
+                        sData = sr(5)
+                        If DateTime.TryParse(sData.Month.ToString & "/" & sData.Day.ToString & "/" & sData.Year.ToString, ok) Then
+                            mese = sData.Month
+                            giorno = sData.Day
                         Else
-                            Stringa = Stringa & sr(2).ToString & " " & sr(3).ToString & "; "
+                            giorno = sData.Month
+                            mese = sData.Day
                         End If
-                    End If
+
+                        If oggi.Month = giorno And oggi.Day = mese Then
+                            If (sr(1).ToString).TrimEnd(" ").Length > 0 Then
+                                Stringa = Stringa & "(" & sr(1).ToString & ")" & sr(2).ToString & " " & sr(3).ToString & "; "
+                            Else
+                                Stringa = Stringa & sr(2).ToString & " " & sr(3).ToString & "; "
+                            End If
+                        End If
+                    Catch f As Exception
+                    End Try
                 Next
                 Stringa = Stringa & vbCr & "Tanti Auguri anche da TORVALIO!"
-                If Stringa.Length > 62 Then
+                If Stringa.EndsWith("; " & vbCr & "Tanti Auguri anche da TORVALIO!") Then
                     MsgBox(Stringa, vbInformation, "Avviso Compleanni")
                 End If
                 sr.Close()
