@@ -17,6 +17,7 @@ Partial Public Class Principale
         ' Any runtime error in either branch jumps to salta, which shows a message and appends one
         ' line to Error.log in the startup folder.
         On Error GoTo salta
+        Dim conAperta As IDbConnection = Nothing
 
         ' "0" selects the Access file whose path is in TextBox5. Any other value selects the MySQL
         ' server described by the four TextBoxi fields.
@@ -27,6 +28,7 @@ Partial Public Class Principale
             ' This local connection shadows the field objConnection, so opening and closing it
             ' here never changes the field that the log-out handler uses.
             Dim objConnection As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & TextBox5.Text & ";Persist Security Info=False")
+            conAperta = objConnection
             Dim myQuery As String
 
             If objConnection.State = ConnectionState.Closed Then
@@ -97,7 +99,7 @@ Partial Public Class Principale
 
                 ' Righe = 1 guarantees at least one row, so Read has a row to return. Only the
                 ' first row's Nome is used.
-                myQuery = "SELECT Nome FROM Utente"
+                myQuery = "SELECT Nome FROM Utente WHERE Attivo='SI'"
                 objCom = New OleDbCommand(myQuery, objConnection)
                 leggitore = objCom.ExecuteReader()
                 leggitore.Read()
@@ -190,6 +192,7 @@ Partial Public Class Principale
             ' The connection string is assembled from the text boxes, so a value containing ';'
             ' would add or change connection settings. The connect timeout is 30 seconds.
             Dim objConnection As New MySqlConnection("Data Source=" + TextBoxiIndirizzo.Text + ";Database=" + TextBoxiDatabase.Text + ";User=" + TextBoxiUser.Text + ";Password=" + TextBoxiPassword.Text + ";Connect Timeout=30;")
+            conAperta = objConnection
             If objConnection.State = ConnectionState.Closed Then
                 objConnection.Open()
             End If
@@ -253,7 +256,7 @@ Partial Public Class Principale
                 Dim leggitore2 As MySqlDataAdapter
 
                 TextBox1.Text = "Amministratore"
-                myQuery = "SELECT Nome FROM Utente"
+                myQuery = "SELECT Nome FROM Utente WHERE Attivo='SI'"
                 objCom = New MySqlCommand(myQuery, objConnection)
                 leggitore = objCom.ExecuteReader()
                 leggitore.Read()
@@ -283,7 +286,7 @@ Partial Public Class Principale
                 ' The MySQL path escapes through MySqlHelper instead of doubling quotes, because
                 ' MySQL also treats backslash as an escape character.
                 yuser = MySqlHelper.EscapeString(yuser)
-                myQuery = "INSERT INTO Operazioni (Data,Ora,Testo,Utente) VALUES ('" & Now.Date & "','" & Now.Hour & ":" & Now.Minute & "','L''Utente Amministratore ha avviato il Software','" & yuser & "');"
+                myQuery = "INSERT INTO Operazioni (Data,Ora,Testo,Utente) VALUES ('" & DataMySql(Now.Date, "D") & "','" & Now.Hour & ":" & Now.Minute & "','L''Utente Amministratore ha avviato il Software','" & yuser & "');"
                 objCom = New MySqlCommand(myQuery, objConnection)
                 leggitore2 = objCom.ExecuteScalar()
                 If objConnection.State = ConnectionState.Open Then
@@ -322,10 +325,12 @@ Partial Public Class Principale
             End If
 
         End If
+        Exit Sub
 salta:
         ' Any nonzero Err.Number counts as True here. The log line looks like "d/m/yyyy Ora:9:5 -
         ' Error Number: 5 Line:0 in Form Principale - Descrizione Tecnica: ...".
         If Err.Number Then
+            If conAperta IsNot Nothing Then conAperta.Close()
             MsgBox("Unexpected error" + Str(Err.Number) & " in Form " _
             + Me.Name.ToString & vbCrLf _
             + "Contattare il Fornitore del Software per segnalare l'errore.")
@@ -356,9 +361,10 @@ salta:
                 MsgBox("Manuale non disponibile!", MsgBoxStyle.Critical)
             Else
                 ' This opens the PDF with the program registered for that file type.
-                Process.Start(Application.StartupPath + "\Manuale.pdf", "open")
+                Process.Start(Application.StartupPath + "\Manuale.pdf")
             End If
         End If
+        Exit Sub
 salta:
         If Err.Number Then
             MsgBox("Unexpected error" + Str(Err.Number) & " in Form " _
@@ -407,30 +413,40 @@ salta:
             If objConnection.State = ConnectionState.Closed Then
                 objConnection.Open()
             End If
-            ' The log-out row is always written through OLE DB to the file named in TextBox5,
-            ' whatever TextBoxiSystem selects.
-            Dim objConnectionUSER As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & TextBox5.Text & ";Persist Security Info=False")
+            ' The log-out row is written through OLE DB to the file named in TextBox5 when
+            ' TextBoxiSystem is "0", otherwise to the MySQL server.
+            If TextBoxiSystem.Text = "0" Then
+                Dim objConnectionUSER As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & TextBox5.Text & ";Persist Security Info=False")
 
-            If objConnectionUSER.State = ConnectionState.Closed Then
-                objConnectionUSER.Open()
-            End If
-            Dim myQuery As String
-            Dim objCom As OleDbCommand
-            Dim leggitore As OleDbDataAdapter
+                If objConnectionUSER.State = ConnectionState.Closed Then
+                    objConnectionUSER.Open()
+                End If
+                Dim myQuery As String
+                Dim objCom As OleDbCommand
+                Dim leggitore As OleDbDataAdapter
 
-            Dim yuser As String
-            yuser = TextBox6.Text
-            yuser = yuser.Replace("'", "''")
+                Dim yuser As String
+                yuser = TextBox6.Text
+                yuser = yuser.Replace("'", "''")
 
-            ' The user name appears twice, once inside the message text and once in the Utente
-            ' column. Both copies use the escaped value.
-            myQuery = "INSERT INTO Operazioni (Data,Ora,Testo,Utente) VALUES ('" & Now.Date & "','" & Now.Hour & ":" & Now.Minute & "','L''Utente con username: " & yuser & " si è disconnesso','" & yuser & "');"
+                ' The user name appears twice, once inside the message text and once in the Utente
+                ' column. Both copies use the escaped value.
+                myQuery = "INSERT INTO Operazioni (Data,Ora,Testo,Utente) VALUES ('" & Now.Date & "','" & Now.Hour & ":" & Now.Minute & "','L''Utente con username: " & yuser & " si è disconnesso','" & yuser & "');"
 
 
-            objCom = New OleDbCommand(myQuery, objConnectionUSER)
-            leggitore = objCom.ExecuteScalar()
-            If objConnectionUSER.State = ConnectionState.Open Then
-                objConnectionUSER.Close()
+                objCom = New OleDbCommand(myQuery, objConnectionUSER)
+                leggitore = objCom.ExecuteScalar()
+                If objConnectionUSER.State = ConnectionState.Open Then
+                    objConnectionUSER.Close()
+                End If
+            Else
+                Dim objConnectionMY As New MySqlConnection("Data Source=" + TextBoxiIndirizzo.Text + ";Database=" + TextBoxiDatabase.Text + ";User=" + TextBoxiUser.Text + ";Password=" + TextBoxiPassword.Text + ";Connect Timeout=30;")
+                objConnectionMY.Open()
+                Dim objComMY As New MySqlCommand("INSERT INTO Operazioni (Data,Ora,Testo,Utente) VALUES ('" & DataMySql(Now.Date, "D") & "','" & Now.Hour & ":" & Now.Minute & "',@Testo,@Utente);", objConnectionMY)
+                objComMY.Parameters.AddWithValue("@Testo", "L'Utente con username: " & TextBox6.Text & " si è disconnesso")
+                objComMY.Parameters.AddWithValue("@Utente", TextBox6.Text)
+                objComMY.ExecuteScalar()
+                objConnectionMY.Close()
             End If
             If objConnection.State = ConnectionState.Open Then
                 objConnection.Close()
@@ -442,6 +458,7 @@ salta:
 
 
         End If
+        Exit Sub
 
 salta:
         If Err.Number Then
