@@ -229,17 +229,20 @@ Partial Public Class Principale
     ''' field converts to an empty string and gives False.
     ''' </summary>
     Public Function ControlloPermessoListini() As Boolean
-        ' This method has no error handler. An exception from the query leaves objConnection open
-        ' and reaches the calling menu handler.
+        ' This method has no error handler. An exception from the query closes the reader and
+        ' objConnection, then reaches the calling menu handler.
         If objConnection.State = ConnectionState.Closed Then objConnection.Open()
         Dim Combinazione = "SELECT PassList FROM PermessoListini WHERE ID=1"
         Dim objCmd = New OleDbCommand(Combinazione, objConnection)
-        Dim objDR = objCmd.ExecuteReader
+        Dim objDR As OleDbDataReader = Nothing
         Dim UltimaCom
-        objDR.Read()
-        UltimaCom = objDR.Item(0)
-        objDR.Close()
-        If objConnection.State = ConnectionState.Open Then objConnection.Close()
+        Try
+            objDR = objCmd.ExecuteReader
+            If objDR.Read() Then UltimaCom = objDR.Item(0) Else UltimaCom = ""
+        Finally
+            If objDR IsNot Nothing Then objDR.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
+        End Try
         If UltimaCom.ToString = "TORVALIO33" Then
             Return True
         Else
