@@ -22,67 +22,70 @@ Partial Public Class Principale
                                         & ";User=" & TextBoxiUser.Text _
                                         & ";Password=" & TextBoxiPassword.Text _
                                         & ";Connect Timeout=30;")
+        Try
 
-        'Controllo se la Connessione è chiusa..
-        If Conn.State = ConnectionState.Closed Then
-            'Allora la Apro
-            Conn.Open()
-        End If
+            'Controllo se la Connessione è chiusa..
+            If Conn.State = ConnectionState.Closed Then
+                'Allora la Apro
+                Conn.Open()
+            End If
 
-        Dim sito
-        'Setto la Query che legge il valore
-        sito = ("SELECT Valore FROM SetPointFidelity WHERE Tipo='GOLD'")
-        'Setto il Comando definendo sito e il DB in cui Operare
-        Dim comando As New MySqlCommand(sito, Conn)
-        'Attivo il lettore dei dati che deve leggere il numero
-        Dim Lettore As MySqlDataReader = comando.ExecuteReader()
+            Dim sito
+            'Setto la Query che legge il valore
+            sito = ("SELECT Valore FROM SetPointFidelity WHERE Tipo='GOLD'")
+            'Setto il Comando definendo sito e il DB in cui Operare
+            Dim comando As New MySqlCommand(sito, Conn)
+            'Attivo il lettore dei dati che deve leggere il numero
+            Dim Lettore As MySqlDataReader = comando.ExecuteReader()
 
-        Lettore.Read() 'Leggo il primo Record 
-        TextBoxGOLD.Text = Lettore.Item(0).ToString 'Metto il Dato letto nella Textbox
+            Lettore.Read() 'Leggo il primo Record 
+            TextBoxGOLD.Text = Lettore.Item(0).ToString 'Metto il Dato letto nella Textbox
 
-        Lettore.Close() 'Chiudo la Lettura dei Dati
+            Lettore.Close() 'Chiudo la Lettura dei Dati
 
-        'Setto la Query che legge il valore
-        sito = ("SELECT Valore FROM SetPointFidelity WHERE Tipo='SILVER'")
-        'Setto il Comando definendo sito e il DB in cui Operare
-        Dim comando1 As New MySqlCommand(sito, Conn)
-        'Attivo il lettore dei dati che deve leggere il numero
-        Dim Lettore1 As MySqlDataReader = comando1.ExecuteReader()
+            'Setto la Query che legge il valore
+            sito = ("SELECT Valore FROM SetPointFidelity WHERE Tipo='SILVER'")
+            'Setto il Comando definendo sito e il DB in cui Operare
+            Dim comando1 As New MySqlCommand(sito, Conn)
+            'Attivo il lettore dei dati che deve leggere il numero
+            Dim Lettore1 As MySqlDataReader = comando1.ExecuteReader()
 
-        Lettore1.Read() 'Leggo il primo Record 
-        TextBoxSILVER.Text = Lettore1.Item(0).ToString 'Metto il Dato letto nella Textbox
+            Lettore1.Read() 'Leggo il primo Record 
+            TextBoxSILVER.Text = Lettore1.Item(0).ToString 'Metto il Dato letto nella Textbox
 
-        Lettore1.Close() 'Chiudo la Lettura dei Dati
+            Lettore1.Close() 'Chiudo la Lettura dei Dati
 
-        'Setto la Query che legge il valore
-        sito = ("SELECT Valore FROM SetPointFidelity WHERE Tipo='IVORY'")
-        'Setto il Comando definendo sito e il DB in cui Operare
-        Dim comando2 As New MySqlCommand(sito, Conn)
-        'Attivo il lettore dei dati che deve leggere il numero
-        Dim Lettore2 As MySqlDataReader = comando2.ExecuteReader()
+            'Setto la Query che legge il valore
+            sito = ("SELECT Valore FROM SetPointFidelity WHERE Tipo='IVORY'")
+            'Setto il Comando definendo sito e il DB in cui Operare
+            Dim comando2 As New MySqlCommand(sito, Conn)
+            'Attivo il lettore dei dati che deve leggere il numero
+            Dim Lettore2 As MySqlDataReader = comando2.ExecuteReader()
 
-        Lettore2.Read() 'Leggo il primo Record 
-        TextBoxIVORY.Text = Lettore2.Item(0).ToString 'Metto il Dato letto nella Textbox
+            Lettore2.Read() 'Leggo il primo Record 
+            TextBoxIVORY.Text = Lettore2.Item(0).ToString 'Metto il Dato letto nella Textbox
 
-        Lettore2.Close() 'Chiudo la Lettura dei Dati
+            Lettore2.Close() 'Chiudo la Lettura dei Dati
 
-        'Setto la Query che legge il valore
-        sito = ("SELECT Valore FROM SetPointFidelity WHERE Tipo='STAR'")
-        'Setto il Comando definendo sito e il DB in cui Operare
-        Dim comando3 As New MySqlCommand(sito, Conn)
-        'Attivo il lettore dei dati che deve leggere il numero
-        Dim Lettore3 As MySqlDataReader = comando3.ExecuteReader()
+            'Setto la Query che legge il valore
+            sito = ("SELECT Valore FROM SetPointFidelity WHERE Tipo='STAR'")
+            'Setto il Comando definendo sito e il DB in cui Operare
+            Dim comando3 As New MySqlCommand(sito, Conn)
+            'Attivo il lettore dei dati che deve leggere il numero
+            Dim Lettore3 As MySqlDataReader = comando3.ExecuteReader()
 
-        Lettore3.Read() 'Leggo il primo Record 
-        TextBoxSTAR.Text = Lettore3.Item(0).ToString 'Metto il Dato letto nella Textbox
+            Lettore3.Read() 'Leggo il primo Record 
+            TextBoxSTAR.Text = Lettore3.Item(0).ToString 'Metto il Dato letto nella Textbox
 
-        Lettore3.Close() 'Chiudo la Lettura dei Dati
+            Lettore3.Close() 'Chiudo la Lettura dei Dati
 
-        'Controllo se la Connessione è aperta..
-        If Conn.State = ConnectionState.Open Then
-            'Allora la Chiudo
-            Conn.Close()
-        End If
+        Finally
+            'Controllo se la Connessione è aperta..
+            If Conn.State = ConnectionState.Open Then
+                'Allora la Chiudo
+                Conn.Close()
+            End If
+        End Try
     End Sub
     Private Sub LoadPointFidelity() 'Carica i valori impostati per i punti fidelty
         If objConnection.State = ConnectionState.Closed Then objConnection.Open() ' Open the Data Connection
@@ -176,6 +179,7 @@ Partial Public Class Principale
                 If Connessione And (StatoInternet = 81 Or StatoInternet = 18 Or StatoInternet = 82 Or StatoInternet = 86) Then
                     If Not BackgroundWorker1.IsBusy Then
                         BackgroundWorker1.RunWorkerAsync()
+                        MODVaggDB(Int(split(0).ToString)) 'Aggiornare NumeroVagg in database
                     End If
                 Else
                     MsgBox("ATTENZIONE!!!" & vbCr & _
@@ -185,7 +189,6 @@ Partial Public Class Principale
                            "oppure contattare il fornitore al numero 0123/456789", MsgBoxStyle.Critical) 'Informazione
                     AggiornamentoSoftwareToolStripMenuItem.Enabled = False
                 End If
-                MODVaggDB(Int(split(0).ToString)) 'Aggiornare NumeroVagg in database
 
             End If
 
@@ -351,9 +354,9 @@ Partial Public Class Principale
         Dim giornoDopoOra = "Ora1<" & DateTime.Now.AddHours(1).Hour
         Dim giornoDopoMinute = "Min1<" & DateTime.Now.AddMinutes(1).Minute
 
-        Dim giornoDopoOraMinute = "(Min1+(Ora1*60))<" & (Int(DateTime.Now.AddMinutes(1).Minute) + (Int(DateTime.Now.Hour)) * 60)
+        Dim giornoDopoOraMinute = "(Min1+(Ora1*60))<" & (Int(DateTime.Now.Minute) + 1 + (Int(DateTime.Now.Hour)) * 60)
 
-        rowAl = "SELECT count(*) FROM Allarme WHERE (OK=1 AND ((" & giornoDopoData & ") AND (" & giornoDopoData & " AND " & giornoDopoOraMinute & ")))"
+        rowAl = "SELECT count(*) FROM Allarme WHERE (OK=1 AND ((Data1<#" & Date.Today.Month & "/" & Date.Today.Day & "/" & Date.Today.Year & "#) OR (" & giornoDopoData & " AND " & giornoDopoOraMinute & ")))"
         comando = New OleDb.OleDbCommand(rowAl, connessioneDB)
         lettoreDB = comando.ExecuteReader()
         lettoreDB.Read()
@@ -380,7 +383,7 @@ Partial Public Class Principale
                        & Date.Today.Year & "#"
 
 
-        rowAl = "SELECT count(*) FROM Allarme WHERE ((OK=1 AND ((" & giornoDopoData & ") AND (" & giornoDopoData & " AND " & giornoDopoOraMinute & "))) OR " & giornoPrimaDataAnno & " )"
+        rowAl = "SELECT count(*) FROM Allarme WHERE ((OK=1 AND ((Data1<#" & Date.Today.Month & "/" & Date.Today.Day & "/" & Date.Today.Year & "#) OR (" & giornoDopoData & " AND " & giornoDopoOraMinute & "))) OR " & giornoPrimaDataAnno & " )"
         comando = New OleDb.OleDbCommand(rowAl, connessioneDB)
         lettoreDB = comando.ExecuteReader()
         lettoreDB.Read()
@@ -404,6 +407,8 @@ Partial Public Class Principale
         End If
 
 fineprocedura:
+        If lettoreDB IsNot Nothing AndAlso Not lettoreDB.IsClosed Then lettoreDB.Close()
+        If connessioneDB IsNot Nothing AndAlso connessioneDB.State = ConnectionState.Open Then connessioneDB.Close()
         If Err.Number <> 0 Then
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & _
                     "Contattare il Fornitore del Software per segnalare l'errore.")
