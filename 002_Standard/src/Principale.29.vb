@@ -501,21 +501,23 @@ Partial Public Class Principale
             If ConnectionSMS.State = ConnectionState.Closed Then
                 ConnectionSMS.Open()
             End If
+            Try
 
-            '*******************     pulisce la tabella anagrafiche
-            '*********    senza questo non scrive bene il recordcount nell'sms_pub
-            sSql = "DELETE * FROM Anagrafica"
-            oCmd04 = New OleDbCommand(sSql, ConnectionSMS)
-            oDr04 = oCmd04.ExecuteScalar
+                '*******************     pulisce la tabella anagrafiche
+                '*********    senza questo non scrive bene il recordcount nell'sms_pub
+                sSql = "DELETE * FROM Anagrafica"
+                oCmd04 = New OleDbCommand(sSql, ConnectionSMS)
+                oDr04 = oCmd04.ExecuteScalar
 
-            sSql = "Alter Table Anagrafica Customer MODIFY Addr int"
-            oCmd04 = New OleDbCommand(sSql, ConnectionSMS)
-            oDr04 = oCmd04.ExecuteScalar
+                sSql = "Alter Table Anagrafica Customer MODIFY Addr int"
+                oCmd04 = New OleDbCommand(sSql, ConnectionSMS)
+                oDr04 = oCmd04.ExecuteScalar
 
-
-            If ConnectionSMS.State = ConnectionState.Open Then
-                ConnectionSMS.Close()
-            End If
+            Finally
+                If ConnectionSMS.State = ConnectionState.Open Then
+                    ConnectionSMS.Close()
+                End If
+            End Try
         Else
             Dim ConnectionSMS As OleDbConnection = New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Application.StartupPath & "\SMSonLine\Database.mdb" & ";Persist Security Info=False")
             Dim sSql As String = ""
