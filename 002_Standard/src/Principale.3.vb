@@ -70,7 +70,7 @@ Partial Public Class Principale
 
 
         Dim F As System.IO.File
-        F.Create(Application.StartupPath & "\" & "LorviTia4.txt")
+        F.Create(Application.StartupPath & "\" & "LorviTia4.txt").Close()
     End Sub
 
     Private Sub AttivazioneModulare()
@@ -441,6 +441,10 @@ Partial Public Class Principale
             Sql1 = "create table FixListiniLong (ID Counter primary key,AAA text)"
             Dim Command3 As OleDbCommand = New OleDbCommand(Sql1, objConnection)
             Dim Adattatore3 As OleDbDataAdapter = CType(Command3.ExecuteScalar, OleDbDataAdapter)
+        Finally
+            If objConnection2.State = ConnectionState.Open Then
+                objConnection2.Close()
+            End If
             If objConnection.State = ConnectionState.Open Then
                 objConnection.Close()
             End If
@@ -474,6 +478,7 @@ Partial Public Class Principale
             Sql1 = "create table TORVALIONews (ID Counter primary key, CodiceN text, DescrizioneN Text, LinkN Memo, ImgN Memo, TestoN Memo, VisualizzatoN int)"
             Dim Command3 As OleDbCommand = New OleDbCommand(Sql1, objConnection)
             Dim Adattatore3 As OleDbDataAdapter = CType(Command3.ExecuteScalar, OleDbDataAdapter)
+        Finally
             If objConnection.State = ConnectionState.Open Then
                 objConnection.Close()
             End If
