@@ -510,9 +510,9 @@ Partial Public Class Principale
                 If esito = a & b & c & Date.Today.Day Then
                     OpenFileDialog1.InitialDirectory = "C:\"
                     OpenFileDialog1.Filter = ("Text Files (*.mdb)|*.mdb")
-                    OpenFileDialog1.ShowDialog()
+                    Dim scelta As DialogResult = OpenFileDialog1.ShowDialog()
 
-                    If OpenFileDialog1.CheckFileExists = True And OpenFileDialog1.FileName.Contains("Database") = True Then
+                    If scelta = DialogResult.OK And OpenFileDialog1.CheckFileExists = True And OpenFileDialog1.FileName.Contains("Database") = True Then
                         If MsgBox("ATTENZIONE !!!" & vbCr & "Si sta per impostare il percorso di rete del cliente." & vbCr & "PROCEDERE?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
 
                             Dim StringaCode As String = ""
@@ -602,9 +602,9 @@ Partial Public Class Principale
 
                 OpenFileDialog1.InitialDirectory = "C:\"
                 OpenFileDialog1.Filter = ("Text Files (*.mdb)|*.mdb")
-                OpenFileDialog1.ShowDialog()
+                Dim scelta As DialogResult = OpenFileDialog1.ShowDialog()
 
-                If OpenFileDialog1.CheckFileExists = True And OpenFileDialog1.FileName.Contains("Database") = True Then
+                If scelta = DialogResult.OK And OpenFileDialog1.CheckFileExists = True And OpenFileDialog1.FileName.Contains("Database") = True Then
                     If MsgBox("ATTENZIONE !!!" & vbCr & "Si sta per impostare il percorso di rete del cliente." & vbCr & "PROCEDERE?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
 
                         '--------------------------------------------------------------------------
@@ -612,48 +612,50 @@ Partial Public Class Principale
                         Dim StringaCode As String = ""
                         TextBox5.Text = OpenFileDialog1.FileName
 
-                        Dim cn As OleDbConnection = New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & TextBox5.Text & ";Persist Security Info=False")
+                        Using cn As OleDbConnection = New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & TextBox5.Text & ";Persist Security Info=False")
 
-                        Dim p As Integer
-                        For p = 0 To OpenFileDialog1.FileName.Length - 1
-                            StringaCode &= Chr(Asc(OpenFileDialog1.FileName.Substring(p, 1)) + 3)
-                        Next
+                            Dim p As Integer
+                            For p = 0 To OpenFileDialog1.FileName.Length - 1
+                                StringaCode &= Chr(Asc(OpenFileDialog1.FileName.Substring(p, 1)) + 3)
+                            Next
 
-                        'Aggiorno il database inserendo il percorso di rete del DB
-                        StringaClient = "INSERT INTO Table19 (Clan,CODICE) VALUES (?,'NET')"
-                        Dim commando As OleDbCommand = New OleDbCommand(StringaClient, objConnection)
-                        commando.Parameters.AddWithValue("@Clan", StringaCode)
-                        Dim AggiornaSoftware As OleDbDataAdapter = commando.ExecuteScalar()
-                        If cn.State = ConnectionState.Closed Then
-                            cn.Open()
-                        End If
-                        Dim risdata As OleDbDataReader
+                            If cn.State = ConnectionState.Closed Then
+                                cn.Open()
+                            End If
+                            Dim risdata As OleDbDataReader
 
-                        'Cerco data dell'ultima installazione ...
-                        StringaClient = "SELECT Data FROM Operazioni ORDER BY ID"
-                        Dim comm As OleDbCommand = New OleDbCommand(StringaClient, cn)
-                        risdata = comm.ExecuteReader()
-                        risdata.Read()
-                        Dim dataSoftware As Date = risdata(0)
-                        risdata.Close()
-                        If cn.State = ConnectionState.Open Then
-                            cn.Close()
-                        End If
+                            'Cerco data dell'ultima installazione ...
+                            StringaClient = "SELECT Data FROM Operazioni ORDER BY ID"
+                            Dim comm As OleDbCommand = New OleDbCommand(StringaClient, cn)
+                            risdata = comm.ExecuteReader()
+                            risdata.Read()
+                            Dim dataSoftware As Date = risdata(0)
+                            risdata.Close()
+                            If cn.State = ConnectionState.Open Then
+                                cn.Close()
+                            End If
 
-                        'Nel percorso del Server ...
-                        StringaClient = "SELECT Data FROM Operazioni ORDER BY ID"
-                        Dim com As OleDbCommand = New OleDbCommand(StringaClient, objConnection)
-                        Dim ris As OleDbDataReader = com.ExecuteReader()
-                        ris.Read()
-                        Dim DataVersoClient As Date = ris(0)
-                        ris.Close()
+                            'Aggiorno il database inserendo il percorso di rete del DB
+                            StringaClient = "INSERT INTO Table19 (Clan,CODICE) VALUES (?,'NET')"
+                            Dim commando As OleDbCommand = New OleDbCommand(StringaClient, objConnection)
+                            commando.Parameters.AddWithValue("@Clan", StringaCode)
+                            Dim AggiornaSoftware As OleDbDataAdapter = commando.ExecuteScalar()
 
-                        If dataSoftware.Date < DataVersoClient.Date Then
+                            'Nel percorso del Server ...
+                            StringaClient = "SELECT Data FROM Operazioni ORDER BY ID"
+                            Dim com As OleDbCommand = New OleDbCommand(StringaClient, objConnection)
+                            Dim ris As OleDbDataReader = com.ExecuteReader()
+                            ris.Read()
+                            Dim DataVersoClient As Date = ris(0)
+                            ris.Close()
 
-                            'Imposto l'ultima data di installazione confrontndo le date del Client Server
-                            Dim com2 As OleDbCommand = New OleDbCommand("UPDATE DatiSoftware SET DataInstall='" & dataSoftware.Month & "/" & dataSoftware.Day & "/" & dataSoftware.Year & "' WHERE ID=0", objConnection)
-                            Dim aggiornamento As OleDbDataAdapter = com2.ExecuteScalar()
-                        End If
+                            If dataSoftware.Date < DataVersoClient.Date Then
+
+                                'Imposto l'ultima data di installazione confrontndo le date del Client Server
+                                Dim com2 As OleDbCommand = New OleDbCommand("UPDATE DatiSoftware SET DataInstall='" & dataSoftware.Month & "/" & dataSoftware.Day & "/" & dataSoftware.Year & "' WHERE ID=0", objConnection)
+                                Dim aggiornamento As OleDbDataAdapter = com2.ExecuteScalar()
+                            End If
+                        End Using
 
                         MsgBox("Postazione impostata come CLIENT." & vbCr & "Il software sarà riavviato per rendere effettive le modifiche.", MsgBoxStyle.Information)
                         Process.Start(Application.ExecutablePath, "open")
