@@ -133,6 +133,7 @@ Partial Public Class Principale
                     Try
                         ' Column 5 is read as the date. A value CDate cannot convert sends this
                         ' row to the Catch below, and the loop goes on with the next row.
+                        DataAnagr = Nothing
                         DataAnagr = CDate(dr2.Item(5))
 
                         'Conctruzione Data Test (Stringa)
@@ -165,7 +166,7 @@ Partial Public Class Principale
                     Catch ex As Exception
                         GiornoAnagr = DataAnagr.Month
                         MeseAnagr = DataAnagr.Day
-                        If DataOggi.Month = GiornoAnagr And DataOggi.Day = MeseAnagr Then
+                        If DataAnagr <> Nothing AndAlso DataOggi.Month = GiornoAnagr And DataOggi.Day = MeseAnagr Then
                             If dr2.Item(1).ToString.TrimEnd(CType(" ", Char)).Length > 0 Then
                                 Stringa = Stringa & "(" & dr2.Item(1).ToString & ")" & dr2.Item(2).ToString & " " & dr2.Item(3).ToString & "; "
                             Else
@@ -177,7 +178,7 @@ Partial Public Class Principale
 
                 Next
                 Stringa = Stringa & vbCr & "Tanti Auguri anche da TORVALIO!"
-                If Stringa.Length > 62 Then
+                If Stringa.EndsWith("; " & vbCr & "Tanti Auguri anche da TORVALIO!") Then
                     MsgBox(Stringa, MsgBoxStyle.Information, "Avviso Compleanni")
                 End If
                 dr2.Close()
@@ -238,42 +239,45 @@ Partial Public Class Principale
                 For i As Integer = 0 To Conta - 1
                     dr2.Read()
 
-                    ' There is no per-row Try here, unlike compleanni. One value CDate cannot
-                    ' convert ends the whole scan through the outer Catch, and no message is
-                    ' shown.
-                    DataAnagr = CDate(dr2.Item(5))
+                    ' A value CDate cannot convert skips this row through the per-row Catch,
+                    ' and the loop goes on with the next row.
+                    Try
+                        DataAnagr = CDate(dr2.Item(5))
 
-                    'Conctruzione Data Test (Stringa)
-                    Dim ArrayString(4) As String
+                        'Conctruzione Data Test (Stringa)
+                        Dim ArrayString(4) As String
 
-                    ArrayString(0) = DataAnagr.Month.ToString()
-                    ArrayString(1) = "/"
-                    ArrayString(2) = DataAnagr.Day.ToString()
-                    ArrayString(3) = "/"
-                    ArrayString(4) = DataAnagr.Year.ToString()
+                        ArrayString(0) = DataAnagr.Month.ToString()
+                        ArrayString(1) = "/"
+                        ArrayString(2) = DataAnagr.Day.ToString()
+                        ArrayString(3) = "/"
+                        ArrayString(4) = DataAnagr.Year.ToString()
 
-                    ' Same crossed comparison as in compleanni. A parse success matches today's
-                    ' month to the stored day and today's day to the stored month; a failure
-                    ' matches them directly.
-                    If Date.TryParse(String.Concat(ArrayString), DataTest) Then
-                        MeseAnagr = DataAnagr.Month
-                        GiornoAnagr = DataAnagr.Day
-                    Else
-                        GiornoAnagr = DataAnagr.Month
-                        MeseAnagr = DataAnagr.Day
-                    End If
-
-                    If DataOggi.Month = GiornoAnagr And DataOggi.Day = MeseAnagr Then
-                        If dr2.Item(1).ToString.TrimEnd(CType(" ", Char)).Length > 0 Then
-                            Stringa = Stringa & "(" & dr2.Item(1).ToString & ")" & dr2.Item(2).ToString & " " & dr2.Item(3).ToString & "; "
+                        ' Same crossed comparison as in compleanni. A parse success matches today's
+                        ' month to the stored day and today's day to the stored month; a failure
+                        ' matches them directly.
+                        If Date.TryParse(String.Concat(ArrayString), DataTest) Then
+                            MeseAnagr = DataAnagr.Month
+                            GiornoAnagr = DataAnagr.Day
                         Else
-                            Stringa = Stringa & dr2.Item(2).ToString & " " & dr2.Item(3).ToString & "; "
+                            GiornoAnagr = DataAnagr.Month
+                            MeseAnagr = DataAnagr.Day
                         End If
-                    End If
+
+                        If DataOggi.Month = GiornoAnagr And DataOggi.Day = MeseAnagr Then
+                            If dr2.Item(1).ToString.TrimEnd(CType(" ", Char)).Length > 0 Then
+                                Stringa = Stringa & "(" & dr2.Item(1).ToString & ")" & dr2.Item(2).ToString & " " & dr2.Item(3).ToString & "; "
+                            Else
+                                Stringa = Stringa & dr2.Item(2).ToString & " " & dr2.Item(3).ToString & "; "
+                            End If
+                        End If
+
+                    Catch ex As Exception
+                    End Try
 
                 Next
                 Stringa = Stringa & vbCr & "Tanti Auguri anche da TORVALIO!"
-                If Stringa.Length > 62 Then
+                If Stringa.EndsWith("; " & vbCr & "Tanti Auguri anche da TORVALIO!") Then
                     MsgBox(Stringa, MsgBoxStyle.Information, "Avviso Compleanni")
                 End If
                 dr2.Close()
