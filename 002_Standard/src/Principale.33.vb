@@ -262,7 +262,7 @@ Partial Public Class Principale
         If System.IO.Directory.Exists(TextBox5.Text.Replace("\Database.mdb", "") & "\Pics") = False Then Exit Sub
 
         If MsgBox("Si desidera esportare anche le immagini associate ai clienti?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
-            FolderBrowserDialog1.ShowDialog()
+            If FolderBrowserDialog1.ShowDialog() <> DialogResult.OK OrElse FolderBrowserDialog1.SelectedPath = "" Then Exit Sub
             Dim filedest, data, fileorg As String
             'Attribuzione del percorso di esportazione e del nome del file
             data = Date.Today.Year.ToString & Date.Today.Month.ToString & Date.Today.Day.ToString & Date.Now.Hour.ToString & Date.Now.Minute.ToString & Date.Now.Second.ToString
@@ -413,17 +413,23 @@ Partial Public Class Principale
             ConnectionOnDB = True
         Catch ex As Exception
             ConnectionOnDB = False
+        Finally
+            dbCon.Dispose()
         End Try
 
     End Function
 
     Private Sub BackgroundWorker9_DoWork(sender As System.Object, e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker9.DoWork
         If ConnectionOn() = True Then
-            InternetCheck = 1
-            AToolStripMenuItem.Image = ArcImg.PictureBox14.Image
+            Me.Invoke(Sub()
+                          InternetCheck = 1
+                          AToolStripMenuItem.Image = ArcImg.PictureBox14.Image
+                      End Sub)
         Else
-            InternetCheck = 0
-            AToolStripMenuItem.Image = ArcImg.PictureBox15.Image
+            Me.Invoke(Sub()
+                          InternetCheck = 0
+                          AToolStripMenuItem.Image = ArcImg.PictureBox15.Image
+                      End Sub)
         End If
     End Sub
 
