@@ -69,44 +69,48 @@ Partial Public Class Principale
         Dim irecord
         Dim visualizzato = 0
 
-        If OldConnectionCliM.State = ConnectionState.Closed Then
-            OldConnectionCliM.Open()
-        End If
-
-        filerCliM = "SELECT count(*) FROM Novità WHERE Codice=?"
-        commandCliM = New OleDbCommand(filerCliM, OldConnectionCliM)
-        commandCliM.Parameters.AddWithValue("?", Convert.ToString(Codice))
-        rs = commandCliM.ExecuteReader
-        rs.Read()
-        irecord = rs(0)
-        rs.Close()
-
-        If irecord > 0 Then
-
-            filerCliM = "SELECT Visualizzato FROM Novità WHERE Codice=?"
-            Dim commandCliM0 As New OleDbCommand(filerCliM, OldConnectionCliM)
-            commandCliM0.Parameters.AddWithValue("?", Convert.ToString(Codice))
-            Dim rs0 As OleDbDataReader = commandCliM0.ExecuteReader
-            rs0.Read()
-
-            If rs0(0) = 0 Then
-                Novità = False
-            Else
-                Novità = True
+        Try
+            If OldConnectionCliM.State = ConnectionState.Closed Then
+                OldConnectionCliM.Open()
             End If
 
-        Else
+            filerCliM = "SELECT count(*) FROM Novità WHERE Codice=?"
+            commandCliM = New OleDbCommand(filerCliM, OldConnectionCliM)
+            commandCliM.Parameters.AddWithValue("?", Convert.ToString(Codice))
+            rs = commandCliM.ExecuteReader
+            rs.Read()
+            irecord = rs(0)
+            rs.Close()
 
-            filerCliM = "INSERT INTO Novità (Codice,Visualizzato) VALUES (?,0)"
-            Dim commandCliM0 As New OleDbCommand(filerCliM, OldConnectionCliM)
-            commandCliM0.Parameters.AddWithValue("?", Convert.ToString(Codice))
-            Dim dataadapterCliM0 As OleDbDataAdapter = commandCliM0.ExecuteScalar
-            Novità = False
-        End If
+            If irecord > 0 Then
 
-        If OldConnectionCliM.State = ConnectionState.Open Then
-            OldConnectionCliM.Close()
-        End If
+                filerCliM = "SELECT Visualizzato FROM Novità WHERE Codice=?"
+                Dim commandCliM0 As New OleDbCommand(filerCliM, OldConnectionCliM)
+                commandCliM0.Parameters.AddWithValue("?", Convert.ToString(Codice))
+                Dim rs0 As OleDbDataReader = commandCliM0.ExecuteReader
+                rs0.Read()
+
+                If rs0(0) = 0 Then
+                    Novità = False
+                Else
+                    Novità = True
+                End If
+                rs0.Close()
+
+            Else
+
+                filerCliM = "INSERT INTO Novità (Codice,Visualizzato) VALUES (?,0)"
+                Dim commandCliM0 As New OleDbCommand(filerCliM, OldConnectionCliM)
+                commandCliM0.Parameters.AddWithValue("?", Convert.ToString(Codice))
+                Dim dataadapterCliM0 As OleDbDataAdapter = commandCliM0.ExecuteScalar
+                Novità = False
+            End If
+
+        Finally
+            If OldConnectionCliM.State = ConnectionState.Open Then
+                OldConnectionCliM.Close()
+            End If
+        End Try
 
     End Function
 
@@ -388,6 +392,7 @@ Partial Public Class Principale
         connectionStringSIZE = "Provider=Microsoft.ACE.OLEDB.12.0;Data Source=" & Application.StartupPath & "\Size.xlsx;Extended Properties=""Excel 12.0;HDR=YES"""
         ConnectionSIZE = New OleDbConnection(connectionStringSIZE)
         If ConnectionSIZE.State = ConnectionState.Closed Then ConnectionSIZE.Open()
+        If ConnectionSIZE.State = ConnectionState.Open Then ConnectionSIZE.Close()
 
     End Sub
 
@@ -420,17 +425,20 @@ Partial Public Class Principale
             End If
 
         Catch ex As Exception
-            If Connection.State = ConnectionState.Closed Then
-                Connection.Open()
-            End If
+            Try
+                If Connection.State = ConnectionState.Closed Then
+                    Connection.Open()
+                End If
 
-            filer = "create table Manuale (ID counter primary key,Argomento text(255),Testo memo,Img1 memo,Img2 memo,Audio memo)"
-            command = New MySqlCommand(filer, Connection)
-            dataadapter = command.ExecuteScalar
-
-            If Connection.State = ConnectionState.Open Then
-                Connection.Close()
-            End If
+                filer = "create table if not exists Manuale (ID int auto_increment primary key,Argomento varchar(255),Testo longtext,Img1 longtext,Img2 longtext,Audio longtext)"
+                command = New MySqlCommand(filer, Connection)
+                dataadapter = command.ExecuteScalar
+            Catch ex2 As Exception
+            Finally
+                If Connection.State = ConnectionState.Open Then
+                    Connection.Close()
+                End If
+            End Try
 
         End Try
 
