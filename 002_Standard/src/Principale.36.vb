@@ -91,6 +91,9 @@ Partial Public Class Principale
                 objconnection4.Close()
             End If
         Catch ex As Exception
+            If objconnection4.State = ConnectionState.Open Then
+                objconnection4.Close()
+            End If
 
         End Try
 
