@@ -37,6 +37,7 @@ Partial Public Class Principale
         Dim Ris As Object
 
         Dim objConnectionX As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & TextBox5.Text & ";Persist Security Info=False")
+        Try
         If objConnectionX.State = ConnectionState.Closed Then
             objConnectionX.Open()
         End If
@@ -44,16 +45,14 @@ Partial Public Class Principale
         Dim sql As String = "INSERT INTO PrimaVolta (ver,Testo,Fatto) VALUES (" & Ver & ",?,0)"
         cmd = New OleDb.OleDbCommand(sql, objConnectionX)
         cmd.Parameters.AddWithValue("@Testo", If(TXT, String.Empty))
-        rs = cmd.ExecuteReader()
-        rs.Read()
+        Ris = cmd.ExecuteNonQuery()
 
-        Ris = rs.Item(0)
-
-        rs.Close()
-
+        Finally
         If objConnectionX.State = ConnectionState.Open Then
             objConnectionX.Close()
         End If
+        objConnectionX.Dispose()
+        End Try
 
     End Sub
     Private Sub ProvaInternet()
