@@ -27,6 +27,7 @@ Partial Public Class Principale
             SQL = "create table AnagraficaDip (ID Counter primary key, Numero text, Tipologia text, Set1 text)"
             Dim cmd As New OleDbCommand(SQL, connessione1)
             Dim adapter As OleDbDataAdapter = cmd.ExecuteScalar
+        Finally
             If connessione1.State = ConnectionState.Open Then connessione1.Close()
         End Try
     End Sub
@@ -49,6 +50,7 @@ Partial Public Class Principale
             SQL = "create table Statistica (ID Counter primary key, Valore1 text, Valore2 text, Valore3 text)"
             Dim cmd As New OleDbCommand(SQL, connessione1)
             Dim adapter As OleDbDataAdapter = cmd.ExecuteScalar
+        Finally
             If connessione1.State = ConnectionState.Open Then connessione1.Close()
         End Try
     End Sub
@@ -76,6 +78,8 @@ Partial Public Class Principale
             End If
             If connessione1.State = ConnectionState.Open Then connessione1.Close()
         Catch ex As Exception
+        Finally
+            If connessione1.State = ConnectionState.Open Then connessione1.Close()
         End Try
     End Sub
 
@@ -133,6 +137,7 @@ Partial Public Class Principale
                     End If
                 End If
             Next
+        Finally
             If connessione1.State = ConnectionState.Open Then connessione1.Close()
         End Try
     End Sub
@@ -193,6 +198,8 @@ Partial Public Class Principale
             RimpiazzaStringaAccess("Merce", "Campo5", "Rey", "Ray", connessione2)
             RimpiazzaStringaAccess("Table20", "CampoA6", "Rey", "Ray", connessione2)
             If connessione2.State = ConnectionState.Open Then connessione2.Close()
+        Finally
+            If connessione1.State = ConnectionState.Open Then connessione1.Close()
         End Try
     End Sub
 
@@ -298,6 +305,7 @@ Partial Public Class Principale
             SQL = "INSERT INTO DurataLAC (Durata) VALUES (180)"
             cmd = New OleDbCommand(SQL, connessione1)
             cmd.ExecuteScalar()
+        Finally
             If connessione1.State = ConnectionState.Open Then connessione1.Close()
         End Try
     End Sub
@@ -339,6 +347,7 @@ Partial Public Class Principale
             SQL = "INSERT INTO TipologieMerce (Tipologia,Dato01,Dato02,Dato03,Dato04) VALUES ('SOLUZIONE','-','-','-','-')"
             cmd = New OleDbCommand(SQL, connessione1)
             cmd.ExecuteScalar()
+        Finally
             If connessione1.State = ConnectionState.Open Then connessione1.Close()
         End Try
     End Sub
@@ -384,6 +393,7 @@ Partial Public Class Principale
             SQL = "UPDATE Merce SET TipoPM=''"
             cmd = New OleDbCommand(SQL, connessione1)
             cmd.ExecuteScalar()
+        Finally
             If connessione1.State = ConnectionState.Open Then connessione1.Close()
         End Try
     End Sub
@@ -420,6 +430,7 @@ Partial Public Class Principale
             SQL = "UPDATE StatCli SET PercentualeSconto='0,00'"
             cmd = New OleDbCommand(SQL, connessione1)
             cmd.ExecuteScalar()
+        Finally
             If connessione1.State = ConnectionState.Open Then connessione1.Close()
         End Try
     End Sub
@@ -444,6 +455,7 @@ Partial Public Class Principale
             SQL &= "Utilizzata int,DataUtilizzata Date,UtilizzataDA int,NomeUtilizzatore text(255))"
             Dim cmd As New OleDbCommand(SQL, connessione1)
             Dim adapter As OleDbDataAdapter = cmd.ExecuteScalar()
+        Finally
             If connessione1.State = ConnectionState.Open Then connessione1.Close()
         End Try
     End Sub
