@@ -59,6 +59,7 @@ Partial Public Class Principale
             ' ExecuteScalar only runs the DDL. Any error from CREATE TABLE is raised inside the
             ' Catch, so it is not handled here and reaches the caller.
             dataadapter3 = comando3.ExecuteScalar
+        Finally
             If ConnessioneIMP.State = ConnectionState.Open Then
                 ConnessioneIMP.Close()
             End If
@@ -98,6 +99,7 @@ Partial Public Class Principale
             StringaSql = "create table FirmaFacile (ID COUNTER primary key, IDCliente int, DataScadenza Date, Firma Memo, DocF Memo, DocR Memo)"
             comando3 = New OleDbCommand(StringaSql, ConnessioneIMP)
             dataadapter3 = comando3.ExecuteScalar
+        Finally
             If ConnessioneIMP.State = ConnectionState.Open Then
                 ConnessioneIMP.Close()
             End If
@@ -138,6 +140,7 @@ Partial Public Class Principale
             StringaSql = "create table VerificaInventarioElenchi (ID COUNTER primary key, NomeElenco text(255), DataElenco Date, NumeroElenco Int)"
             comando3 = New OleDbCommand(StringaSql, ConnessioneIMP)
             dataadapter3 = comando3.ExecuteScalar
+        Finally
             If ConnessioneIMP.State = ConnectionState.Open Then
                 ConnessioneIMP.Close()
             End If
@@ -165,6 +168,7 @@ Partial Public Class Principale
             StringaSql = "create table VerificaControlloElenchi (ID COUNTER primary key, NomeElenco text(255), DataElenco Date, NumeroElenco Int)"
             comando3 = New OleDbCommand(StringaSql, ConnessioneIMP)
             dataadapter3 = comando3.ExecuteScalar
+        Finally
             If ConnessioneIMP.State = ConnectionState.Open Then
                 ConnessioneIMP.Close()
             End If
@@ -188,6 +192,7 @@ Partial Public Class Principale
             ' This table gets no CREATE statement here. It is left to DuplicaTabella, with Table20
             ' passed as the source name.
             DuplicaTabella("Table20", "VerificaInventarioBase")
+        Finally
             ' The probe may have left the connection open, so it is closed here after
             ' DuplicaTabella returns.
             If ConnessioneIMP.State = ConnectionState.Open Then
@@ -210,6 +215,7 @@ Partial Public Class Principale
             End If
         Catch ex As Exception
             DuplicaTabella("Table20", "VerificaInventarioControllo")
+        Finally
             If ConnessioneIMP.State = ConnectionState.Open Then
                 ConnessioneIMP.Close()
             End If
@@ -255,6 +261,7 @@ Partial Public Class Principale
             StringaSql = "UPDATE DatiFatture SET ProgressivoInvio=''"
             comando = New OleDbCommand(StringaSql, ConnessioneProgressivo)
             comando.ExecuteScalar()
+        Finally
             If ConnessioneProgressivo.State = ConnectionState.Open Then
                 ConnessioneProgressivo.Close()
             End If
@@ -294,6 +301,7 @@ Partial Public Class Principale
             StringaSql = "UPDATE IntestazioneFattura SET REAUfficio=''"
             comando = New OleDbCommand(StringaSql, ConnessioneProgressivo)
             comando.ExecuteScalar()
+        Finally
             If ConnessioneProgressivo.State = ConnectionState.Open Then
                 ConnessioneProgressivo.Close()
             End If
@@ -323,6 +331,7 @@ Partial Public Class Principale
             StringaSql = "UPDATE IntestazioneFattura SET REANumero=''"
             comando = New OleDbCommand(StringaSql, ConnessioneProgressivo)
             comando.ExecuteScalar()
+        Finally
             If ConnessioneProgressivo.State = ConnectionState.Open Then
                 ConnessioneProgressivo.Close()
             End If
@@ -353,6 +362,7 @@ Partial Public Class Principale
             StringaSql = "UPDATE IntestazioneFattura SET REAStatoLiquidazione='LS'"
             comando = New OleDbCommand(StringaSql, ConnessioneProgressivo)
             comando.ExecuteScalar()
+        Finally
             If ConnessioneProgressivo.State = ConnectionState.Open Then
                 ConnessioneProgressivo.Close()
             End If
@@ -391,6 +401,7 @@ Partial Public Class Principale
             StringaSql = "UPDATE DatiFatture SET REAUfficio=''"
             comando = New OleDbCommand(StringaSql, ConnessioneProgressivo)
             comando.ExecuteScalar()
+        Finally
             If ConnessioneProgressivo.State = ConnectionState.Open Then
                 ConnessioneProgressivo.Close()
             End If
@@ -419,6 +430,7 @@ Partial Public Class Principale
             StringaSql = "UPDATE DatiFatture SET REANumero=''"
             comando = New OleDbCommand(StringaSql, ConnessioneProgressivo)
             comando.ExecuteScalar()
+        Finally
             If ConnessioneProgressivo.State = ConnectionState.Open Then
                 ConnessioneProgressivo.Close()
             End If
@@ -448,6 +460,7 @@ Partial Public Class Principale
             StringaSql = "UPDATE DatiFatture SET REAStatoLiquidazione='LS'"
             comando = New OleDbCommand(StringaSql, ConnessioneProgressivo)
             comando.ExecuteScalar()
+        Finally
             If ConnessioneProgressivo.State = ConnectionState.Open Then
                 ConnessioneProgressivo.Close()
             End If
@@ -490,6 +503,7 @@ Partial Public Class Principale
             StringaSql = "UPDATE DDT SET Numerazione=' '"
             comando = New OleDbCommand(StringaSql, ConnessioneProgressivo)
             comando.ExecuteScalar()
+        Finally
             If ConnessioneProgressivo.State = ConnectionState.Open Then
                 ConnessioneProgressivo.Close()
             End If
@@ -543,6 +557,7 @@ Partial Public Class Principale
             StringaSql = "UPDATE LentineScheda SET BarcodeSX=''"
             comando2 = New OleDbCommand(StringaSql, ConnessioneProgressivo)
             comando2.ExecuteScalar()
+        Finally
             If ConnessioneProgressivo.State = ConnectionState.Open Then
                 ConnessioneProgressivo.Close()
             End If
@@ -977,10 +992,11 @@ Partial Public Class Principale
             End If
             CMImp = New OleDb.OleDbCommand(Creazione, ConnessioneIMP)
             DaImp = CMImp.ExecuteScalar
+            Return True
+        Finally
             If ConnessioneIMP.State = ConnectionState.Open Then
                 ConnessioneIMP.Close()
             End If
-            Return True
         End Try
     End Function
 
@@ -1018,6 +1034,7 @@ Partial Public Class Principale
             Next
             comando = New OleDbCommand(Aggiorna, ConnessioneProgressivo)
             comando.ExecuteScalar()
+        Finally
             If ConnessioneProgressivo.State = ConnectionState.Open Then
                 ConnessioneProgressivo.Close()
             End If
