@@ -39,6 +39,8 @@ Partial Public Class Principale
             ' only ever holds Nothing.
             Dim da As OleDbDataAdapter = cmd.ExecuteScalar()
             If Connessione.State = ConnectionState.Open Then Connessione.Close()
+        Finally
+            Connessione.Dispose()
         End Try
     End Sub
 
@@ -65,6 +67,8 @@ Partial Public Class Principale
             Dim da As OleDbDataAdapter = cmd.ExecuteScalar()
 
             If Connessione.State = ConnectionState.Open Then Connessione.Close()
+        Finally
+            Connessione.Dispose()
         End Try
     End Sub
 
