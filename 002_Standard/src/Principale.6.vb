@@ -73,6 +73,8 @@ Partial Public Class Principale
             Dim ComandoT6 As New OleDbCommand(Str, Connessione)
             Dim Table6 As OleDbDataAdapter = ComandoT6.ExecuteScalar
             If Connessione.State = ConnectionState.Open Then Connessione.Close()
+        Finally
+            If Connessione.State = ConnectionState.Open Then Connessione.Close()
         End Try
 
         'VERIFICHIAMO IL CAMPO Pagina
@@ -137,6 +139,8 @@ Partial Public Class Principale
             Dim ComandoU12 As New OleDbCommand(Str, Connessione)
             ComandoU12.ExecuteScalar()
 
+            If Connessione.State = ConnectionState.Open Then Connessione.Close()
+        Finally
             If Connessione.State = ConnectionState.Open Then Connessione.Close()
         End Try
 
@@ -206,6 +210,8 @@ Partial Public Class Principale
             ComandoU5.ExecuteScalar()
 
             If Connessione.State = ConnectionState.Open Then Connessione.Close()
+        Finally
+            If Connessione.State = ConnectionState.Open Then Connessione.Close()
         End Try
 
     End Sub
@@ -247,6 +253,8 @@ Partial Public Class Principale
             Dim ComandoU8 As New OleDbCommand(Str, Connessione)
             ComandoU8.ExecuteScalar()
             If Connessione.State = ConnectionState.Open Then Connessione.Close()
+        Finally
+            If Connessione.State = ConnectionState.Open Then Connessione.Close()
         End Try
     End Sub
 
@@ -278,6 +286,8 @@ Partial Public Class Principale
             Str = "UPDATE Visite SET OcchioDominante=0"
             Dim ComandoU1 As New OleDbCommand(Str, Connessione)
             ComandoU1.ExecuteScalar()
+            If Connessione.State = ConnectionState.Open Then Connessione.Close()
+        Finally
             If Connessione.State = ConnectionState.Open Then Connessione.Close()
         End Try
     End Sub
@@ -325,6 +335,8 @@ Partial Public Class Principale
             Dim ComandoT2 As New OleDbCommand(Str, Connessione)
             Dim Table2 As OleDbDataAdapter = ComandoT2.ExecuteScalar
             If Connessione.State = ConnectionState.Open Then Connessione.Close()
+        Finally
+            If Connessione.State = ConnectionState.Open Then Connessione.Close()
         End Try
 
 
@@ -364,6 +376,8 @@ Partial Public Class Principale
             Dim ComandoT2 As New OleDbCommand(Str, Connessione)
             Dim Table2 As OleDbDataAdapter = ComandoT2.ExecuteScalar
             If Connessione.State = ConnectionState.Open Then Connessione.Close()
+        Finally
+            If Connessione.State = ConnectionState.Open Then Connessione.Close()
         End Try
 
     End Sub
@@ -401,6 +415,8 @@ Partial Public Class Principale
             Str = "create table StoricoTempMIAMIecr3i (ID COUNTER primary key, CodiceFiscale text(255), NumeroDocumento text(255), NumeroDispositivo text(255), DataEmissione Date, TotaleLMN Double, Inviato Int, DataOperazione Date, Protocollo Text(255), CodEsito text(255))"
             Dim ComandoT2 As New OleDbCommand(Str, Connessione)
             Dim Table2 As OleDbDataAdapter = ComandoT2.ExecuteScalar
+            If Connessione.State = ConnectionState.Open Then Connessione.Close()
+        Finally
             If Connessione.State = ConnectionState.Open Then Connessione.Close()
         End Try
 
@@ -440,6 +456,8 @@ Partial Public Class Principale
             Dim ComandoT2 As New OleDbCommand(Str, Connessione)
             Dim Table2 As OleDbDataAdapter = ComandoT2.ExecuteScalar
             If Connessione.State = ConnectionState.Open Then Connessione.Close()
+        Finally
+            If Connessione.State = ConnectionState.Open Then Connessione.Close()
         End Try
 
     End Sub
@@ -478,6 +496,8 @@ Partial Public Class Principale
             Dim ComandoT2 As New OleDbCommand(Str, Connessione)
             Dim Table2 As OleDbDataAdapter = ComandoT2.ExecuteScalar
             If Connessione.State = ConnectionState.Open Then Connessione.Close()
+        Finally
+            If Connessione.State = ConnectionState.Open Then Connessione.Close()
         End Try
 
     End Sub
@@ -515,6 +535,8 @@ Partial Public Class Principale
             Str = "create table StoricoTempRCHGlobe (ID COUNTER primary key, CodiceFiscale text(255), NumeroDocumento text(255), NumeroDispositivo text(255), DataEmissione Date, TotaleLMN Double, Inviato Int, DataOperazione Date, Protocollo Text(255), CodEsito text(255))"
             Dim ComandoT2 As New OleDbCommand(Str, Connessione)
             Dim Table2 As OleDbDataAdapter = ComandoT2.ExecuteScalar
+            If Connessione.State = ConnectionState.Open Then Connessione.Close()
+        Finally
             If Connessione.State = ConnectionState.Open Then Connessione.Close()
         End Try
 
