@@ -20,7 +20,7 @@ Partial Public Class Principale
         ' when done. The data file path comes from TextBox5, so that box must hold the database
         ' path before this runs. The Jet 4.0 OLE DB provider is 32-bit only, so the process has to
         ' run as 32-bit.
-        Dim cn As OleDb.OleDbConnection = New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & TextBox5.Text & ";Persist Security Info=False")
+        Using cn As OleDb.OleDbConnection = New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & TextBox5.Text & ";Persist Security Info=False")
         Dim Part As String
         Try
             ' The Catch below treats any exception as "table missing". A locked file or a wrong
@@ -1041,6 +1041,7 @@ Partial Public Class Principale
             End If
         End Try
 
+        End Using
 
     End Sub
 
