@@ -62,11 +62,13 @@ Partial Public Class Principale
             Dim myReader2 As OleDbDataAdapter
             myReader2 = MyCommand.ExecuteScalar()
             ' Reached only when both CREATE statements succeed. An exception in either one skips
-            ' this Close.
+            ' this Close, and the Finally below closes the connection instead.
             If MyConnection2.State = ConnectionState.Open Then
                 MyConnection2.Close()
             End If
 
+        Finally
+            MyConnection2.Close()
         End Try
     End Sub
 
@@ -113,6 +115,8 @@ Partial Public Class Principale
             If MyConnection2.State = ConnectionState.Open Then
                 MyConnection2.Close()
             End If
+        Finally
+            MyConnection2.Close()
         End Try
 
     End Sub
@@ -160,6 +164,8 @@ Partial Public Class Principale
             If MyConnection2.State = ConnectionState.Open Then
                 MyConnection2.Close()
             End If
+        Finally
+            MyConnection2.Close()
         End Try
 
     End Sub
@@ -205,6 +211,8 @@ Partial Public Class Principale
             If MyConnection2.State = ConnectionState.Open Then
                 MyConnection2.Close()
             End If
+        Finally
+            MyConnection2.Close()
         End Try
     End Sub
 
@@ -252,6 +260,8 @@ Partial Public Class Principale
             If MyConnection2.State = ConnectionState.Open Then
                 MyConnection2.Close()
             End If
+        Finally
+            MyConnection2.Close()
         End Try
     End Sub
 
@@ -299,6 +309,8 @@ Partial Public Class Principale
                 MyConnection2.Close()
             End If
 
+        Finally
+            MyConnection2.Close()
         End Try
 
     End Sub
@@ -347,6 +359,8 @@ Partial Public Class Principale
             If MyConnection2.State = ConnectionState.Open Then
                 MyConnection2.Close()
             End If
+        Finally
+            MyConnection2.Close()
         End Try
 
     End Sub
@@ -394,6 +408,8 @@ Partial Public Class Principale
             If MyConnection2.State = ConnectionState.Open Then
                 MyConnection2.Close()
             End If
+        Finally
+            MyConnection2.Close()
         End Try
 
     End Sub
@@ -441,6 +457,8 @@ Partial Public Class Principale
             If MyConnection2.State = ConnectionState.Open Then
                 MyConnection2.Close()
             End If
+        Finally
+            MyConnection2.Close()
         End Try
 
     End Sub
@@ -484,6 +502,8 @@ Partial Public Class Principale
             If MyConnection2.State = ConnectionState.Open Then
                 MyConnection2.Close()
             End If
+        Finally
+            MyConnection2.Close()
         End Try
 
     End Sub
@@ -532,6 +552,8 @@ Partial Public Class Principale
                 MyConnection2.Close()
             End If
 
+        Finally
+            MyConnection2.Close()
         End Try
 
     End Sub
@@ -578,6 +600,8 @@ Partial Public Class Principale
                 MyConnection2.Close()
             End If
 
+        Finally
+            MyConnection2.Close()
         End Try
     End Sub
 
@@ -620,6 +644,8 @@ Partial Public Class Principale
                 MyConnection2.Close()
             End If
 
+        Finally
+            MyConnection2.Close()
         End Try
     End Sub
 
@@ -663,6 +689,8 @@ Partial Public Class Principale
                 MyConnection2.Close()
             End If
 
+        Finally
+            MyConnection2.Close()
         End Try
     End Sub
 
