@@ -503,13 +503,19 @@ Partial Public Class Principale
                 SQL = "SELECT DataInstall FROM DatiSoftware WHERE ID=0"
                 Dim dbCmd3 As OleDbCommand = New OleDbCommand(SQL, dbcn)
                 Dim DR3 As OleDbDataReader = dbCmd3.ExecuteReader()
-                DR3.Read()
-                Dim VerDB As Date = DR3(0)
-                DR3.Close()
-                VerDBDate = VerDB
+                Try
+                    DR3.Read()
+                    Dim VerDB As Date = DR3(0)
+                    DR3.Close()
+                    VerDBDate = VerDB
+                Catch
+                    DR3.Close()
+                    dbcn.Close()
+                    Throw
+                End Try
             End If
 
-            Dim VerDate As Date = "20/03/2013"
+            Dim VerDate As Date = New Date(2013, 3, 20)
             ' Only an install strictly later than VerDate gets the first PassList value. An
             ' install on that day or earlier gets the second.
             If VerDBDate > VerDate Then
