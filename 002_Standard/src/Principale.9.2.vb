@@ -43,6 +43,10 @@ Partial Public Class Principale
             If DBConnection.State = ConnectionState.Open Then
                 DBConnection.Close()
             End If
+        Finally
+            If DBConnection.State = ConnectionState.Open Then
+                DBConnection.Close()
+            End If
         End Try
 
     End Sub
@@ -85,6 +89,10 @@ Partial Public Class Principale
             If DBConnection.State = ConnectionState.Open Then
                 DBConnection.Close()
             End If
+        Finally
+            If DBConnection.State = ConnectionState.Open Then
+                DBConnection.Close()
+            End If
         End Try
 
     End Sub
@@ -116,6 +124,9 @@ Partial Public Class Principale
                 DBConnection.Close()
             End If
         Catch ex As Exception
+            If DBConnection.State = ConnectionState.Open Then
+                DBConnection.Close()
+            End If
         End Try
     End Sub
 
@@ -169,18 +180,18 @@ Partial Public Class Principale
                 ' Read, so it relies on Preventivi not changing between the two queries.
                 For k As Integer = 0 To TrovatiN - 1
                     R7.Read()
-                    ' The date is built as the text "Giorno/Mese/Anno" and converted with the
-                    ' current culture, so it is read as intended only where the system date order
-                    ' is day first. For example, 5, 3 and 2012 give "5/3/2012", which is 5 March
+                    ' The date is built as the text "Giorno/Mese/Anno" and converted with a
+                    ' day-first culture, whatever the system date order. For example, 5, 3 and
+                    ' 2012 give "5/3/2012", which is 5 March
                     ' 2012.
-                    Dim dating As Date = R7.Item(1) & "/" & R7.Item(2) & "/" & R7.Item(3)
+                    Dim dating As Date = Date.Parse(CStr(R7.Item(1) & "/" & R7.Item(2) & "/" & R7.Item(3)), New System.Globalization.CultureInfo("it-IT"))
                     ' The literals are parsed with the same culture. The top rate is 20 before
                     ' 17/09/2011, 21 up to 30/09/2013 and 22 from 01/10/2013, so a quote dated
                     ' 5/3/2012 gets 0,4,10,21.
-                    If dating < "17/09/2011" Then
+                    If dating < Date.Parse("17/09/2011", New System.Globalization.CultureInfo("it-IT")) Then
                         comm = "INSERT INTO IvaPreventivi (IDFattura,IVA1,IVA2,IVA3,IVA4) VALUES (?,0,4,10,20)"
                     Else
-                        If dating < "01/10/2013" Then
+                        If dating < Date.Parse("01/10/2013", New System.Globalization.CultureInfo("it-IT")) Then
                             comm = "INSERT INTO IvaPreventivi (IDFattura,IVA1,IVA2,IVA3,IVA4) VALUES (?,0,4,10,21)"
                         Else
                             comm = "INSERT INTO IvaPreventivi (IDFattura,IVA1,IVA2,IVA3,IVA4) VALUES (?,0,4,10,22)"
@@ -193,6 +204,10 @@ Partial Public Class Principale
                 Next
                 R7.Close()
             End If
+            If DBConnection.State = ConnectionState.Open Then
+                DBConnection.Close()
+            End If
+        Finally
             If DBConnection.State = ConnectionState.Open Then
                 DBConnection.Close()
             End If
@@ -243,13 +258,13 @@ Partial Public Class Principale
                 For k As Integer = 0 To TrovatiN - 1
                     R7.Read()
                     ' The same day-first conversion as in TabIvaPreventivi applies.
-                    Dim dating As Date = R7.Item(1) & "/" & R7.Item(2) & "/" & R7.Item(3)
+                    Dim dating As Date = Date.Parse(CStr(R7.Item(1) & "/" & R7.Item(2) & "/" & R7.Item(3)), New System.Globalization.CultureInfo("it-IT"))
                     ' The thresholds are 20 before 17/09/2011, 21 before 01/10/2013 and 22 after
                     ' that.
-                    If dating < "17/09/2011" Then
+                    If dating < Date.Parse("17/09/2011", New System.Globalization.CultureInfo("it-IT")) Then
                         comm = "INSERT INTO IvaOrdinazioni (IDFattura,IVA1,IVA2,IVA3,IVA4) VALUES (?,0,4,10,20)"
                     Else
-                        If dating < "01/10/2013" Then
+                        If dating < Date.Parse("01/10/2013", New System.Globalization.CultureInfo("it-IT")) Then
                             comm = "INSERT INTO IvaOrdinazioni (IDFattura,IVA1,IVA2,IVA3,IVA4) VALUES (?,0,4,10,21)"
                         Else
                             comm = "INSERT INTO IvaOrdinazioni (IDFattura,IVA1,IVA2,IVA3,IVA4) VALUES (?,0,4,10,22)"
@@ -261,6 +276,10 @@ Partial Public Class Principale
                 Next
                 R7.Close()
             End If
+            If DBConnection.State = ConnectionState.Open Then
+                DBConnection.Close()
+            End If
+        Finally
             If DBConnection.State = ConnectionState.Open Then
                 DBConnection.Close()
             End If
@@ -308,13 +327,13 @@ Partial Public Class Principale
                 Dim R7 As OleDbDataReader = com7.ExecuteReader()
                 For k As Integer = 0 To TrovatiN - 1
                     R7.Read()
-                    Dim dating As Date = R7.Item(1) & "/" & R7.Item(2) & "/" & R7.Item(3)
+                    Dim dating As Date = Date.Parse(CStr(R7.Item(1) & "/" & R7.Item(2) & "/" & R7.Item(3)), New System.Globalization.CultureInfo("it-IT"))
                     ' The thresholds match the other rate tables, so a receipt dated 01/10/2013
                     ' already gets 22.
-                    If dating < "17/09/2011" Then
+                    If dating < Date.Parse("17/09/2011", New System.Globalization.CultureInfo("it-IT")) Then
                         comm = "INSERT INTO IvaRicFisc (IDFattura,IVA1,IVA2,IVA3,IVA4) VALUES (?,0,4,10,20)"
                     Else
-                        If dating < "01/10/2013" Then
+                        If dating < Date.Parse("01/10/2013", New System.Globalization.CultureInfo("it-IT")) Then
                             comm = "INSERT INTO IvaRicFisc (IDFattura,IVA1,IVA2,IVA3,IVA4) VALUES (?,0,4,10,21)"
                         Else
                             comm = "INSERT INTO IvaRicFisc (IDFattura,IVA1,IVA2,IVA3,IVA4) VALUES (?,0,4,10,22)"
@@ -326,6 +345,10 @@ Partial Public Class Principale
                 Next
                 R7.Close()
             End If
+            If DBConnection.State = ConnectionState.Open Then
+                DBConnection.Close()
+            End If
+        Finally
             If DBConnection.State = ConnectionState.Open Then
                 DBConnection.Close()
             End If
@@ -372,13 +395,12 @@ Partial Public Class Principale
                 Dim R7 As OleDbDataReader = com7.ExecuteReader()
                 For k As Integer = 0 To TrovatiN - 1
                     R7.Read()
-                    Dim dating As Date = R7.Item(1) & "/" & R7.Item(2) & "/" & R7.Item(3)
-                    ' The thresholds match the other rate tables. The values depend on day-first
-                    ' parsing of both the row date and these literals.
-                    If dating < "17/09/2011" Then
+                    Dim dating As Date = Date.Parse(CStr(R7.Item(1) & "/" & R7.Item(2) & "/" & R7.Item(3)), New System.Globalization.CultureInfo("it-IT"))
+                    ' The thresholds match the other rate tables.
+                    If dating < Date.Parse("17/09/2011", New System.Globalization.CultureInfo("it-IT")) Then
                         comm = "INSERT INTO IvaFattureR (IDFattura,IVA1,IVA2,IVA3,IVA4) VALUES (?,0,4,10,20)"
                     Else
-                        If dating < "01/10/2013" Then
+                        If dating < Date.Parse("01/10/2013", New System.Globalization.CultureInfo("it-IT")) Then
                             comm = "INSERT INTO IvaFattureR (IDFattura,IVA1,IVA2,IVA3,IVA4) VALUES (?,0,4,10,21)"
                         Else
                             comm = "INSERT INTO IvaFattureR (IDFattura,IVA1,IVA2,IVA3,IVA4) VALUES (?,0,4,10,22)"
@@ -390,6 +412,10 @@ Partial Public Class Principale
                 Next
                 R7.Close()
             End If
+            If DBConnection.State = ConnectionState.Open Then
+                DBConnection.Close()
+            End If
+        Finally
             If DBConnection.State = ConnectionState.Open Then
                 DBConnection.Close()
             End If
@@ -450,12 +476,12 @@ Partial Public Class Principale
                 ' The loop relies on the count of Fatture matching the rows read.
                 For k As Integer = 0 To TrovatiN - 1
                     R7.Read()
-                    Dim dating As Date = R7.Item(1) & "/" & R7.Item(2) & "/" & R7.Item(3)
+                    Dim dating As Date = Date.Parse(CStr(R7.Item(1) & "/" & R7.Item(2) & "/" & R7.Item(3)), New System.Globalization.CultureInfo("it-IT"))
                     ' The thresholds match the other rate tables: 20, 21 and 22 for the top rate.
-                    If dating < "17/09/2011" Then
+                    If dating < Date.Parse("17/09/2011", New System.Globalization.CultureInfo("it-IT")) Then
                         comm = "INSERT INTO IvaFatture (IDFattura,IVA1,IVA2,IVA3,IVA4) VALUES (?,0,4,10,20)"
                     Else
-                        If dating < "01/10/2013" Then
+                        If dating < Date.Parse("01/10/2013", New System.Globalization.CultureInfo("it-IT")) Then
                             comm = "INSERT INTO IvaFatture (IDFattura,IVA1,IVA2,IVA3,IVA4) VALUES (?,0,4,10,21)"
                         Else
                             comm = "INSERT INTO IvaFatture (IDFattura,IVA1,IVA2,IVA3,IVA4) VALUES (?,0,4,10,22)"
@@ -467,6 +493,10 @@ Partial Public Class Principale
                 Next
                 R7.Close()
             End If
+            If DBConnection.State = ConnectionState.Open Then
+                DBConnection.Close()
+            End If
+        Finally
             If DBConnection.State = ConnectionState.Open Then
                 DBConnection.Close()
             End If
