@@ -36,6 +36,8 @@ Partial Public Class Principale
             Dim ds As OleDb.OleDbDataAdapter = CType(cmd.ExecuteScalar(), OleDb.OleDbDataAdapter)
 
             If myConnection.State = ConnectionState.Open Then myConnection.Close()
+        Finally
+            myConnection.Dispose()
         End Try
     End Sub
     ''' <summary>
@@ -69,6 +71,8 @@ Partial Public Class Principale
             Dim ds As OleDb.OleDbDataAdapter = CType(cmd.ExecuteScalar(), OleDb.OleDbDataAdapter)
 
             If myConnection.State = ConnectionState.Open Then myConnection.Close()
+        Finally
+            myConnection.Dispose()
         End Try
     End Sub
     Private Sub TabContenutoVolantini()
@@ -94,6 +98,8 @@ Partial Public Class Principale
             Dim ds As OleDb.OleDbDataAdapter = CType(cmd.ExecuteScalar(), OleDb.OleDbDataAdapter)
 
             If myConnection.State = ConnectionState.Open Then myConnection.Close()
+        Finally
+            myConnection.Dispose()
         End Try
     End Sub
     Private Sub TabVolantiniTot()
@@ -117,6 +123,8 @@ Partial Public Class Principale
             Dim ds As OleDb.OleDbDataAdapter = CType(cmd.ExecuteScalar(), OleDb.OleDbDataAdapter)
 
             If myConnection.State = ConnectionState.Open Then myConnection.Close()
+        Finally
+            myConnection.Dispose()
         End Try
     End Sub
     Private Sub TabVolantini()
@@ -146,6 +154,8 @@ Partial Public Class Principale
             Dim ds As OleDb.OleDbDataAdapter = CType(cmd.ExecuteScalar(), OleDb.OleDbDataAdapter)
 
             If myConnection.State = ConnectionState.Open Then myConnection.Close()
+        Finally
+            myConnection.Dispose()
         End Try
     End Sub
     Private Sub TabOfferteVolantini()
@@ -169,6 +179,8 @@ Partial Public Class Principale
             Dim ds As OleDb.OleDbDataAdapter = CType(cmd.ExecuteScalar(), OleDb.OleDbDataAdapter)
 
             If myConnection.State = ConnectionState.Open Then myConnection.Close()
+        Finally
+            myConnection.Dispose()
         End Try
     End Sub
     Private Sub TabDateListini()
@@ -191,6 +203,8 @@ Partial Public Class Principale
             Dim cmd As New OleDb.OleDbCommand(strsql, myConnection)
             Dim ds As OleDb.OleDbDataAdapter = CType(cmd.ExecuteScalar(), OleDb.OleDbDataAdapter)
             If myConnection.State = ConnectionState.Open Then myConnection.Close()
+        Finally
+            myConnection.Dispose()
         End Try
     End Sub
 End Class
