@@ -4,7 +4,7 @@ Partial Public Class ProveLAC
 
     ''' <summary>
     ''' Shows the ProvaLAC6 fitting for the current IDCliente and Pagina, or resets its fields when
-    ''' no row exists. The connection is opened if closed and always closed again on normal exit, so
+    ''' no row exists. The connection is opened if closed and always closed again on exit, so
     ''' callers cannot count on it staying open.
     ''' </summary>
     Private Sub CaricaProva6()
@@ -30,6 +30,7 @@ Partial Public Class ProveLAC
             strSql = "SELECT * FROM ProvaLAC6 WHERE Cliente=" & IDCliente & " AND Pagina=" & Pagina
             Dim daClient As New OleDbCommand(strSql, objConnection)
             Dim dr1 As OleDbDataReader = daClient.ExecuteReader()
+            Try
 
             dr1.Read()
 
@@ -56,6 +57,12 @@ Partial Public Class ProveLAC
             TextBox125.Text = dr1.Item(19)
             TextBox115.Text = dr1.Item(20)
             TextBox126.Text = dr1.Item(21)
+            Finally
+                dr1.Close()
+                If objConnection.State = ConnectionState.Open Then
+                    objConnection.Close()
+                End If
+            End Try
 
         Else
             ' Text fields reset to empty and numeric fields to "0,00", which uses a comma as the
