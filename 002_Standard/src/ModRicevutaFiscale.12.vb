@@ -275,16 +275,16 @@ NEXT_inserisciriga:
             Exit Sub
         End If
 
-        ' Reads the current row rather than the clicked cell's row. Each cell must be non-empty,
-        ' or ToString fails.
-        ComboBox2.SelectedItem = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(0).Value.ToString
-        TextBox10.Text = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(1).Value.ToString
-        ComboBox5.SelectedItem = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(2).Value.ToString
-        TextBox11.Text = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(3).Value.ToString
+        ' Reads the current row rather than the clicked cell's row. An empty cell loads as an
+        ' empty string.
+        ComboBox2.SelectedItem = Convert.ToString(DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(0).Value)
+        TextBox10.Text = Convert.ToString(DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(1).Value)
+        ComboBox5.SelectedItem = Convert.ToString(DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(2).Value)
+        TextBox11.Text = Convert.ToString(DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(3).Value)
         ' Loads the 3-decimal price, so re-entering the line keeps its full precision.
-        TextBox12.Text = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(9).Value.ToString
-        ComboBox3.Text = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(6).Value.ToString
-        TextBox14.Text = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value.ToString
+        TextBox12.Text = Convert.ToString(DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(9).Value)
+        ComboBox3.Text = Convert.ToString(DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(6).Value)
+        TextBox14.Text = Convert.ToString(DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value)
         Button2.Visible = True
     End Sub
 
