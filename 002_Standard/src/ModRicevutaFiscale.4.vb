@@ -104,6 +104,9 @@ Partial Public Class ModRicevutaFiscale
 ' On any error the user gets a message and a line is appended to Error.log in the startup folder;
 ' hour and minute are written without zero padding.
 err_riempiMisura:
+        If objConnection.State <> ConnectionState.Closed Then
+            objConnection.Close()
+        End If
         If Err.Number <> 0 Then
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim SL As IO.StreamWriter
@@ -165,6 +168,9 @@ err_riempiMisura:
         End If
         Exit Sub
 err_riempiPagamento:
+        If objConnection.State <> ConnectionState.Closed Then
+            objConnection.Close()
+        End If
         If Err.Number <> 0 Then
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim SL As IO.StreamWriter
