@@ -58,6 +58,7 @@ Partial Public Class ModRicevutaFiscale
         Dim note1 As String
         Dim note2 As String
         Dim COMM1 As OleDbCommand
+        On Error GoTo L0
         COMM1 = New OleDbCommand
         'APERTURA DEL DB
         If objConnection.State = ConnectionState.Closed Then objConnection.Open()
@@ -83,7 +84,7 @@ Partial Public Class ModRicevutaFiscale
 
         If TextBox1.Text <> "" Then GIORNO = TextBox1.Text
 
-        strsql9 = "UPDATE RicevuteFiscali SET Numero=" & ComboBox7.Text & ",Giorno=" & GIORNO & ",Mese=" & ComboBox9.Text & ",Anno=" & ComboBox1.Text & ",Pagamento='" & ComboBox4.Text & "',ST=" & TextBox15.Text & ",SIN=" & TextBox16.Text & ",SIM=" & TextBox17.Text & " WHERE ID=" & FATTURA & ""
+        strsql9 = "UPDATE RicevuteFiscali SET Numero=" & ComboBox7.Text & ",Giorno=" & GIORNO & ",Mese=" & ComboBox9.Text & ",Anno=" & ComboBox1.Text & ",Pagamento='" & ComboBox4.Text & "',ST=" & Str(Val(TextBox15.Text.Replace(",", "."))) & ",SIN=" & Str(Val(TextBox16.Text.Replace(",", "."))) & ",SIM=" & Str(Val(TextBox17.Text.Replace(",", "."))) & " WHERE ID=" & FATTURA & ""
 
         CommandSQL = New OleDbCommand(strsql9, objConnection)
         ADO = CommandSQL.ExecuteScalar()
@@ -344,6 +345,7 @@ Partial Public Class ModRicevutaFiscale
 
         ADO1.Close()
 
+L0:
         If objConnection.State = ConnectionState.Open Then objConnection.Close()
         If Err.Number <> 0 Then
             'SCRITTURA DELL'ERRORE SU FILE DI TESTO
@@ -426,6 +428,7 @@ Partial Public Class ModRicevutaFiscale
         If objConnection.State = ConnectionState.Open Then objConnection.Close()
 
 L0:
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
         If Err.Number <> 0 Then
             'SCRITTURA DELL'ERRORE SU FILE DI TESTO
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
