@@ -238,12 +238,12 @@ Partial Public Class ModRicevutaFiscale
                 ' The rate rows are drawn once, on the last pass, after every grid row has been
                 ' summed.
                 If j = DataGridView1.RowCount - 1 Then
-                    ' TotStr keeps the text up to one digit past the comma and only sets the width
-                    ' used for right alignment. X1 & Y is what gets printed.
-                    Dim TotStr As String = X1.ToString().Substring(0, X1.ToString().IndexOf(",") + 2)
+                    ' TotStr keeps the text up to one digit past the comma (all of it without a
+                    ' comma) and only sets the alignment width. X1 & Y is what gets printed.
+                    Dim TotStr As String = X1.ToString().Substring(0, If(X1.ToString().IndexOf(",") < 0, X1.ToString().Length, X1.ToString().IndexOf(",") + 2))
 
                     If UBound(Split(X1, ","), 1) = 1 Then
-                        If TotStr.LastIndexOf(",") = TotStr.Length - 2 Then
+                        If X1.ToString().LastIndexOf(",") = X1.ToString().Length - 2 Then
                             x = 10
                             Y = "0"
                         ElseIf TotStr.LastIndexOf(",") = TotStr.Length - 1 Then
@@ -265,9 +265,9 @@ Partial Public Class ModRicevutaFiscale
                     ' converts it through the current culture.
                     STRI1 = "0,00"
                     e.Graphics.DrawString(STRI1 & ",00", StileTesto, Brushes.Black, 300 - (Int(STRI1.ToString.Length) * 5) + (x), 873)
-                    Dim TotIvaStr As String = X2.ToString().Substring(0, X2.ToString().IndexOf(",") + 2)
+                    Dim TotIvaStr As String = X2.ToString().Substring(0, If(X2.ToString().IndexOf(",") < 0, X2.ToString().Length, X2.ToString().IndexOf(",") + 2))
                     If UBound(Split(X2, ","), 1) = 1 Then
-                        If TotIvaStr.LastIndexOf(",") = TotIvaStr.Length - 2 Then
+                        If X2.ToString().LastIndexOf(",") = X2.ToString().Length - 2 Then
                             x = 10
                             Y = "0"
                         ElseIf TotIvaStr.LastIndexOf(",") = TotIvaStr.Length - 1 Then
@@ -288,9 +288,9 @@ Partial Public Class ModRicevutaFiscale
                     ' 22 give 100 / 100 * 22 = 22.
                     STRI2 = ((X2 - I2) / 100) * FIVA2
                     STRI2 = Math.Round(STRI2, 2, MidpointRounding.AwayFromZero)
-                    Dim TotStrI2 As String = STRI2.ToString().Substring(0, STRI2.ToString().IndexOf(",") + 2)
+                    Dim TotStrI2 As String = STRI2.ToString().Substring(0, If(STRI2.ToString().IndexOf(",") < 0, STRI2.ToString().Length, STRI2.ToString().IndexOf(",") + 2))
                     If UBound(Split(STRI2, ","), 1) = 1 Then
-                        If TotStrI2.LastIndexOf(",") = TotStrI2.Length - 2 Then
+                        If STRI2.ToString().LastIndexOf(",") = STRI2.ToString().Length - 2 Then
                             x = 10
                             Y = "0"
                         ElseIf TotStrI2.LastIndexOf(",") = TotStrI2.Length - 1 Then
@@ -304,9 +304,9 @@ Partial Public Class ModRicevutaFiscale
                         Y = ",00"
                     End If
                     e.Graphics.DrawString(STRI2 & Y, StileTesto, Brushes.Black, 300 - (Int(TotStrI2.ToString.Length) * 5) + (x), 895)
-                    Dim TotIvaStr3 As String = X3.ToString().Substring(0, X3.ToString().IndexOf(",") + 2)
+                    Dim TotIvaStr3 As String = X3.ToString().Substring(0, If(X3.ToString().IndexOf(",") < 0, X3.ToString().Length, X3.ToString().IndexOf(",") + 2))
                     If UBound(Split(X3, ","), 1) = 1 Then
-                        If TotIvaStr3.LastIndexOf(",") = TotIvaStr3.Length - 2 Then
+                        If X3.ToString().LastIndexOf(",") = X3.ToString().Length - 2 Then
                             x = 10
                             Y = "0"
                         ElseIf TotIvaStr3.LastIndexOf(",") = TotIvaStr3.Length - 1 Then
@@ -326,9 +326,9 @@ Partial Public Class ModRicevutaFiscale
 
                     STRI3 = ((X3 - I3) / 100) * FIVA3
                     STRI3 = Math.Round(STRI3, 2, MidpointRounding.AwayFromZero)
-                    Dim TotStr3 As String = STRI3.ToString().Substring(0, STRI3.ToString().IndexOf(",") + 2)
+                    Dim TotStr3 As String = STRI3.ToString().Substring(0, If(STRI3.ToString().IndexOf(",") < 0, STRI3.ToString().Length, STRI3.ToString().IndexOf(",") + 2))
                     If UBound(Split(STRI3, ","), 1) = 1 Then
-                        If TotStr3.LastIndexOf(",") = TotStr3.Length - 2 Then
+                        If STRI3.ToString().LastIndexOf(",") = STRI3.ToString().Length - 2 Then
                             x = 10
                             Y = "0"
                         ElseIf TotStr3.LastIndexOf(",") = TotStr3.Length - 1 Then
@@ -344,9 +344,9 @@ Partial Public Class ModRicevutaFiscale
 
                     e.Graphics.DrawString(STRI3 & Y, StileTesto, Brushes.Black, 300 - (Int(TotStr3.ToString.Length) * 5) + (x), 917)
 
-                    Dim TotIvaStr4 As String = X4.ToString().Substring(0, X4.ToString().IndexOf(",") + 2)
+                    Dim TotIvaStr4 As String = X4.ToString().Substring(0, If(X4.ToString().IndexOf(",") < 0, X4.ToString().Length, X4.ToString().IndexOf(",") + 2))
                     If UBound(Split(TotIvaStr4, ","), 1) = 1 Then
-                        If TotIvaStr4.LastIndexOf(",") = TotIvaStr4.Length - 2 Then
+                        If X4.ToString().LastIndexOf(",") = X4.ToString().Length - 2 Then
                             x = 10
                             Y = "0"
                         ElseIf TotIvaStr4.LastIndexOf(",") = TotIvaStr4.Length - 1 Then
@@ -365,9 +365,9 @@ Partial Public Class ModRicevutaFiscale
 
                     STRI4 = ((X4 - I4) / 100) * FIVA4
                     STRI4 = Math.Round(STRI4, 2, MidpointRounding.AwayFromZero)
-                    Dim TotStr4 As String = STRI4.ToString().Substring(0, STRI4.ToString().IndexOf(",") + 2)
+                    Dim TotStr4 As String = STRI4.ToString().Substring(0, If(STRI4.ToString().IndexOf(",") < 0, STRI4.ToString().Length, STRI4.ToString().IndexOf(",") + 2))
                     If UBound(Split(STRI4, ","), 1) = 1 Then
-                        If TotStr4.LastIndexOf(",") = TotStr4.Length - 2 Then
+                        If STRI4.ToString().LastIndexOf(",") = STRI4.ToString().Length - 2 Then
                             x = 10
                             Y = "0"
                         ElseIf TotStr4.LastIndexOf(",") = TotStr4.Length - 1 Then
@@ -387,9 +387,9 @@ Partial Public Class ModRicevutaFiscale
             ' The running TOTIVA from the loop is replaced here. Column 7 values whose rate
             ' matches none of FIVA1..FIVA4 are therefore left out of the printed total.
             TOTIVA = I1 + I2 + I3 + I4
-            Dim TotIvaB As String = TOTIVA.ToString().Substring(0, TOTIVA.ToString().IndexOf(",") + 2)
+            Dim TotIvaB As String = TOTIVA.ToString().Substring(0, If(TOTIVA.ToString().IndexOf(",") < 0, TOTIVA.ToString().Length, TOTIVA.ToString().IndexOf(",") + 2))
             If UBound(Split(TOTIVA, ","), 1) = 1 Then
-                If TotIvaB.LastIndexOf(",") = TotIvaB.Length - 2 Then
+                If TOTIVA.ToString().LastIndexOf(",") = TOTIVA.ToString().Length - 2 Then
                     x = 10
                     Y = "0"
                 ElseIf TotIvaB.LastIndexOf(",") = TotIvaB.Length - 1 Then
@@ -407,9 +407,9 @@ Partial Public Class ModRicevutaFiscale
 
             TOTIMP = X1 + X2 + X3 + X4
 
-            totimpB = TOTIMP.ToString().Substring(0, TOTIMP.ToString().IndexOf(",") + 2)
+            totimpB = TOTIMP.ToString().Substring(0, If(TOTIMP.ToString().IndexOf(",") < 0, TOTIMP.ToString().Length, TOTIMP.ToString().IndexOf(",") + 2))
             If UBound(Split(TOTIMP, ","), 1) = 1 Then
-                If totimpB.LastIndexOf(",") = totimpB.Length - 2 Then
+                If TOTIMP.ToString().LastIndexOf(",") = TOTIMP.ToString().Length - 2 Then
                     x = 10
                     Y = "0"
                 ElseIf totimpB.LastIndexOf(",") = totimpB.Length - 1 Then
@@ -429,7 +429,7 @@ Partial Public Class ModRicevutaFiscale
             ' An empty box counts as 0; non-numeric text raises an error and jumps to Errore.
             TotDaPag = TOTIMP - TOTIVA + If(TextBox15.Text = "", 0, TextBox15.Text * (1)) + If(TextBox16.Text = "", 0, TextBox16.Text * (1)) + If(TextBox17.Text = "", 0, TextBox17.Text * (1))
 
-            ntotdap = TotDaPag.ToString().Substring(0, ntotdap.ToString().IndexOf(",") + 2)
+            ntotdap = TotDaPag.ToString()
             If UBound(Split(TotDaPag, ","), 1) = 1 Then
                 If ntotdap.LastIndexOf(",") = ntotdap.Length - 2 Then
                     x = 10
@@ -448,9 +448,9 @@ Partial Public Class ModRicevutaFiscale
             Dim TOTSCO As Double
             ' TOTSCO sums the per-rate taxes, to which the first rate adds 0.
             TOTSCO = STRI1 + STRI2 + STRI3 + STRI4
-            Dim TotScoStr As String = TOTSCO.ToString().Substring(0, TOTSCO.ToString().IndexOf(",") + 2)
+            Dim TotScoStr As String = TOTSCO.ToString().Substring(0, If(TOTSCO.ToString().IndexOf(",") < 0, TOTSCO.ToString().Length, TOTSCO.ToString().IndexOf(",") + 2))
             If UBound(Split(TOTSCO, ","), 1) = 1 Then
-                If TotScoStr.LastIndexOf(",") = TotScoStr.Length - 2 Then
+                If TOTSCO.ToString().LastIndexOf(",") = TOTSCO.ToString().Length - 2 Then
                     x = 10
                     Y = "0"
                 ElseIf TotScoStr.LastIndexOf(",") = TotScoStr.Length - 1 Then
@@ -549,6 +549,7 @@ Partial Public Class ModRicevutaFiscale
             NumPagParziale = NumPagParziale + 1
         End If
         If objConnection.State = ConnectionState.Open Then objConnection.Close()
+        TestFont.Dispose() : TestFont9.Dispose() : StileCampiGrassetto.Dispose() : StileTesto.Dispose() : STileTitolo.Dispose() : StileNonGrasseto.Dispose()
 
         Exit Sub
 Errore:
@@ -565,6 +566,7 @@ Errore:
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             AppendAllText(Application.StartupPath & "\Error.log", Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbNewLine)
         End If
+        TestFont.Dispose() : TestFont9.Dispose() : StileCampiGrassetto.Dispose() : StileTesto.Dispose() : STileTitolo.Dispose() : StileNonGrasseto.Dispose()
 
     End Sub
 End Class
