@@ -276,6 +276,7 @@ err_eh:
         TextBox8.Text = Reader.Item(7).ToString
         TextBox9.Text = Reader.Item(8).ToString
         TextBox22.Text = Reader.Item(10).ToString
+        controlloradiobutton()
         ' This runs after the text boxes are filled, because their change handlers force a radio
         ' button choice. Setting it earlier would be overwritten. "R" picks RadioButton1, and any
         ' other value, including empty, picks RadioButton2.
