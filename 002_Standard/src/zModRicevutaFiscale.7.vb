@@ -55,6 +55,7 @@ Exit Sub
 
 errorHand:
     If Err.Number <> 0 Then
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
         MsgBox("Unexpected error" & " " & Err.Number.ToString & " " & " in Form " & Me.Name.ToString + vbNewLine + "Contattare il Fornitore del Software per segnalare l'errore.")
         Const filename As String = "\Error.log"
         ' Day, month, hour and minute are written without leading zeros, so a time of 9:05 appears
@@ -119,6 +120,7 @@ Exit Sub
 
 errorHand:
     If Err.Number <> 0 Then
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
         MsgBox("Unexpected error" & " " & Err.Number.ToString & " " & " in Form " & Me.Name.ToString + vbNewLine + "Contattare il Fornitore del Software per segnalare l'errore.")
         Const filename As String = "\Error.log"
         File.AppendAllText(Application.StartupPath & filename, Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbNewLine)
@@ -409,6 +411,7 @@ Exit Sub
 
 errorHand:
     If Err.Number <> 0 Then
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
         MsgBox("Unexpected error" & " " & Err.Number.ToString & " " & " in Form " & Me.Name.ToString + vbNewLine + "Contattare il Fornitore del Software per segnalare l'errore.")
         Const filename As String = "\Error.log"
         File.AppendAllText(Application.StartupPath & filename, Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbNewLine)
