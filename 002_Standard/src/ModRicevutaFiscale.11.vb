@@ -276,7 +276,7 @@ Partial Public Class ModRicevutaFiscale
 
                     ' These amounts are formatted as text that uses a comma as the decimal
                     ' separator. A value with no comma gets ",00" added and no x shift.
-                    iva1totimp = iva1.ToString.Substring(0, iva1.ToString.IndexOf(",") + 2)
+                    iva1totimp = iva1.ToString.Substring(0, If(iva1.ToString.IndexOf(",") < 0, iva1.ToString.Length, iva1.ToString.IndexOf(",") + 2))
                     If UBound(Split(iva1, ",")) = 1 Then '5,555 - totale iva  0,56
                         If iva1.ToString.LastIndexOf(",") = iva1.ToString.Length - 2 Then
                             Viva = 10
@@ -299,7 +299,7 @@ Partial Public Class ModRicevutaFiscale
                     totiva1 = "0,00"
                     e.Graphics.DrawString(totiva1 & ",00", fontratiL, Brushes.Black, 300 - Int(totiva1.ToString.Length) * 5 + Viva, 873) 'carta libera
 
-                    iva2totimp = iva2.ToString.Substring(0, iva2.ToString.IndexOf(",") + 2)
+                    iva2totimp = iva2.ToString.Substring(0, If(iva2.ToString.IndexOf(",") < 0, iva2.ToString.Length, iva2.ToString.IndexOf(",") + 2))
                     If UBound(Split(iva2, ",")) = 1 Then '5,555 - totale iva  0,56
                         If iva2.ToString.LastIndexOf(",") = iva2.ToString.Length - 2 Then
                             Viva = 10
@@ -324,7 +324,7 @@ Partial Public Class ModRicevutaFiscale
                     totiva2 = (iva2 - objgrid) / 100 * FIVA2
                     totiva2 = Round(totiva2, 2, MidpointRounding.AwayFromZero)
 
-                    zxXCV = totiva2.ToString.Substring(0, totiva2.ToString.IndexOf(",") + 2)
+                    zxXCV = totiva2.ToString.Substring(0, If(totiva2.ToString.IndexOf(",") < 0, totiva2.ToString.Length, totiva2.ToString.IndexOf(",") + 2))
                     If UBound(Split(totiva2, ",")) = 1 Then '5,555 - totale iva  0,56
                         If totiva2.ToString.LastIndexOf(",") = totiva2.ToString.Length - 2 Then
                             Viva = 10
@@ -343,7 +343,7 @@ Partial Public Class ModRicevutaFiscale
                     e.Graphics.DrawString(totiva2 & a, fontratiL, Brushes.Black, 300 - Int(zxXCV.ToString.Length) * 5 + Viva, 895) 'carta libera
 
 
-                    iva3totimp = iva3.ToString.Substring(0, iva3.ToString.IndexOf(",") + 2)
+                    iva3totimp = iva3.ToString.Substring(0, If(iva3.ToString.IndexOf(",") < 0, iva3.ToString.Length, iva3.ToString.IndexOf(",") + 2))
 
                     If UBound(Split(iva3, ",")) = 1 Then '5,555 - totale iva  0,56
                         If iva3.ToString.LastIndexOf(",") = iva3.ToString.Length - 2 Then
@@ -365,7 +365,7 @@ Partial Public Class ModRicevutaFiscale
                     totiva3 = (iva3 - objgrid8) / 100 * FIVA3
                     totiva3 = Round(totiva3, 2, MidpointRounding.AwayFromZero)
 
-                    vl1 = totiva3.ToString.Substring(0, totiva3.ToString.IndexOf(",") + 2)
+                    vl1 = totiva3.ToString.Substring(0, If(totiva3.ToString.IndexOf(",") < 0, totiva3.ToString.Length, totiva3.ToString.IndexOf(",") + 2))
                     If UBound(Split(totiva3, ",")) = 1 Then '5,555 - totale iva  0,56
                         If totiva3.ToString.LastIndexOf(",") = totiva3.ToString.Length - 2 Then
                             Viva = 10
@@ -383,7 +383,7 @@ Partial Public Class ModRicevutaFiscale
                     e.Graphics.DrawString(totiva3 & a, fontratiL, Brushes.Black, 300 - Int(vl1.ToString.Length) * 5 + Viva, 917) 'carta libera
 
 
-                    iva4totimp = iva4.ToString.Substring(0, iva4.ToString.IndexOf(",") + 2)
+                    iva4totimp = iva4.ToString.Substring(0, If(iva4.ToString.IndexOf(",") < 0, iva4.ToString.Length, iva4.ToString.IndexOf(",") + 2))
 
                     If UBound(Split(iva4totimp, ",")) = 1 Then '5,555 - totale iva  0,56
                         If iva4.ToString.LastIndexOf(",") = iva4.ToString.Length - 2 Then
@@ -404,7 +404,7 @@ Partial Public Class ModRicevutaFiscale
 
                     totiva4 = (iva4 - ZK) / 100 * FIVA4
                     totiva4 = Round(totiva4, 2, MidpointRounding.AwayFromZero)
-                    iva3totimp = totiva4.ToString.Substring(0, totiva4.ToString.IndexOf(",") + 2)
+                    iva3totimp = totiva4.ToString.Substring(0, If(totiva4.ToString.IndexOf(",") < 0, totiva4.ToString.Length, totiva4.ToString.IndexOf(",") + 2))
                     If UBound(Split(totiva4, ",")) = 1 Then '5,555 - totale iva  0,56
                         If totiva4.ToString.LastIndexOf(",") = totiva4.ToString.Length - 2 Then
                             Viva = 10
@@ -427,7 +427,7 @@ Partial Public Class ModRicevutaFiscale
             ' totimpnet is rebuilt here from the cell 7 sums of the four rates only, so the
             ' running total from the loop is replaced.
             totimpnet = tofvasca + objgrid + objgrid8 + ZK '845,1825
-            zxXCV = totimpnet.ToString.Substring(0, totimpnet.ToString.IndexOf(",") + 2)
+            zxXCV = totimpnet.ToString.Substring(0, If(totimpnet.ToString.IndexOf(",") < 0, totimpnet.ToString.Length, totimpnet.ToString.IndexOf(",") + 2))
             If UBound(Split(totimpnet, ",")) = 1 Then '5,555 - totale iva  0,56
                 If totimpnet.ToString.LastIndexOf(",") = totimpnet.ToString.Length - 2 Then
                     Viva = 10
@@ -446,7 +446,7 @@ Partial Public Class ModRicevutaFiscale
 
             'TOTALE IMPONIBILE
             totdoc = iva1 + iva2 + iva3 + iva4 '509,75 - 845,1825   +.00
-            cent = totdoc.ToString.Substring(0, totdoc.ToString.IndexOf(",") + 2)
+            cent = totdoc.ToString.Substring(0, If(totdoc.ToString.IndexOf(",") < 0, totdoc.ToString.Length, totdoc.ToString.IndexOf(",") + 2))
             If UBound(Split(totdoc, ",")) = 1 Then '5,555 - totale iva  0,56
                 If totdoc.ToString.LastIndexOf(",") = totdoc.ToString.Length - 2 Then
                     Viva = 10
@@ -467,7 +467,7 @@ Partial Public Class ModRicevutaFiscale
             ' Multiplying by 1 turns the text of TextBox15 to TextBox17 into numbers. An empty box
             ' counts as 0; non-numeric text raises an error, which jumps to errH and stops the page.
             totimpnet = totdoc - totimpnet + If(TextBox15.Text = "", 0, TextBox15.Text * 1) + If(TextBox16.Text = "", 0, TextBox16.Text * 1) + If(TextBox17.Text = "", 0, TextBox17.Text * 1)  '845,1825  335,57 -509,6125=171,0575+45+10=226,06
-            netto = totimpnet.ToString.Substring(0, totimpnet.ToString.IndexOf(",") + 2)
+            netto = totimpnet.ToString.Substring(0, If(totimpnet.ToString.IndexOf(",") < 0, totimpnet.ToString.Length, totimpnet.ToString.IndexOf(",") + 2))
             If UBound(Split(totimpnet, ",")) = 1 Then '5,555 - totale iva  0,56
                 If totimpnet.ToString.LastIndexOf(",") = totimpnet.ToString.Length - 2 Then
                     Viva = 10
@@ -487,7 +487,7 @@ Partial Public Class ModRicevutaFiscale
 
             tot = totiva1 + totiva2 + totiva3 + totiva4
 
-            centtot = tot.ToString.Substring(0, tot.ToString.IndexOf(",") + 2)
+            centtot = tot.ToString.Substring(0, If(tot.ToString.IndexOf(",") < 0, tot.ToString.Length, tot.ToString.IndexOf(",") + 2))
             If UBound(Split(tot, ",")) = 1 Then '5,555 - totale iva  0,56
                 If tot.ToString.LastIndexOf(",") = tot.ToString.Length - 2 Then
                     Viva = 10
@@ -615,6 +615,7 @@ errH:
             ' day/month/year, the time, the error number, Erl, the form and the description.
             System.IO.File.AppendAllText(fileReader, Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
         End If
+        fontNormal.Dispose() : fontratiL.Dispose() : fontBold.Dispose() : fontBoldSmall.Dispose() : fontPagamenti.Dispose() : fontTof.Dispose()
     End Sub
 
 #End Region
