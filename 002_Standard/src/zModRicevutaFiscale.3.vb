@@ -315,7 +315,7 @@ Partial Public Class zModRicevutaFiscale
                 ' grid rows this block never runs.
                 If R = Me.DataGridView1.RowCount - 1 Then
                     'iva 1
-                    ImpImp1S = ImpImp1.ToString.Substring(0, ImpImp1.ToString.IndexOf(",") + 2)
+                    ImpImp1S = ImpImp1.ToString.Substring(0, If(ImpImp1.ToString.IndexOf(",") < 0, ImpImp1.ToString.Length, ImpImp1.ToString.IndexOf(",") + 2))
                     If UBound(Split(CStr(ImpImp1), ",", -1, CompareMethod.Binary)) = 1 Then
                         If ImpImp1.ToString.LastIndexOf(",") = ImpImp1.ToString.Length - 2 Then
                             NSpazi = 10
@@ -339,7 +339,7 @@ Partial Public Class zModRicevutaFiscale
                     e.Graphics.DrawString(IVAImp1 & ",00", fntngr, System.Drawing.Brushes.Black, 300 - Int(IVAImp1.ToString.Length) * 5 + NSpazi, 873)
 
                     'iva 2
-                    ImpImp2S = ImpImp2.ToString.Substring(0, ImpImp2.ToString.IndexOf(",") + 2)
+                    ImpImp2S = ImpImp2.ToString.Substring(0, If(ImpImp2.ToString.IndexOf(",") < 0, ImpImp2.ToString.Length, ImpImp2.ToString.IndexOf(",") + 2))
                     If UBound(Split(CStr(ImpImp2), ",", -1, CompareMethod.Binary)) = 1 Then
                         If ImpImp2.ToString.LastIndexOf(",") = ImpImp2.ToString.Length - 2 Then
                             NSpazi = 10
@@ -361,7 +361,7 @@ Partial Public Class zModRicevutaFiscale
                     ' 19,8, printed as 19,80.
                     IVAImp2 = (ImpImp2 - Sconto2) / 100 * FIVA2
                     IVAImp2 = Math.Round(IVAImp2, 2, MidpointRounding.AwayFromZero)
-                    IVAImp2S = IVAImp2.ToString.Substring(0, IVAImp2.ToString.IndexOf(",") + 2)
+                    IVAImp2S = IVAImp2.ToString.Substring(0, If(IVAImp2.ToString.IndexOf(",") < 0, IVAImp2.ToString.Length, IVAImp2.ToString.IndexOf(",") + 2))
                     If UBound(Split(CStr(IVAImp2), ",", -1, CompareMethod.Binary)) = 1 Then
                         If IVAImp2.ToString.LastIndexOf(",") = IVAImp2.ToString.Length - 2 Then
                             NSpazi = 10
@@ -379,7 +379,7 @@ Partial Public Class zModRicevutaFiscale
                     e.Graphics.DrawString(IVAImp2 & Accodamento, fntngr, System.Drawing.Brushes.Black, 300 - Int(IVAImp2S.ToString.Length) * 5 + NSpazi, 895)
 
                     'iva 3
-                    ImpImp3S = ImpImp3.ToString.Substring(0, ImpImp3.ToString.IndexOf(",") + 2)
+                    ImpImp3S = ImpImp3.ToString.Substring(0, If(ImpImp3.ToString.IndexOf(",") < 0, ImpImp3.ToString.Length, ImpImp3.ToString.IndexOf(",") + 2))
                     If UBound(Split(CStr(ImpImp3), ",", -1, CompareMethod.Binary)) = 1 Then
                         If ImpImp3.ToString.LastIndexOf(",") = ImpImp3.ToString.Length - 2 Then
                             NSpazi = 10
@@ -398,7 +398,7 @@ Partial Public Class zModRicevutaFiscale
                     e.Graphics.DrawString(ImpImp3 & Accodamento, fntngr, System.Drawing.Brushes.Black, 210 - Int(ImpImp3S.ToString.Length) * 5 + NSpazi, 917)
                     IVAImp3 = (ImpImp3 - Sconto3) / 100 * FIVA3
                     IVAImp3 = Math.Round(IVAImp3, 2, MidpointRounding.AwayFromZero)
-                    IVAImp3S = IVAImp3.ToString.Substring(0, IVAImp3.ToString.IndexOf(",") + 2)
+                    IVAImp3S = IVAImp3.ToString.Substring(0, If(IVAImp3.ToString.IndexOf(",") < 0, IVAImp3.ToString.Length, IVAImp3.ToString.IndexOf(",") + 2))
                     If UBound(Split(CStr(IVAImp3), ",", -1, CompareMethod.Binary)) = 1 Then
                         If IVAImp3.ToString.LastIndexOf(",") = IVAImp3.ToString.Length - 2 Then
                             NSpazi = 10
@@ -416,7 +416,7 @@ Partial Public Class zModRicevutaFiscale
                     e.Graphics.DrawString(IVAImp3 & Accodamento, fntngr, System.Drawing.Brushes.Black, 300 - Int(IVAImp3S.ToString.Length) * 5 + NSpazi, 917)
 
                     'iva 4
-                    ImpImp4S = ImpImp4.ToString.Substring(0, ImpImp4.ToString.IndexOf(",") + 2)
+                    ImpImp4S = ImpImp4.ToString.Substring(0, If(ImpImp4.ToString.IndexOf(",") < 0, ImpImp4.ToString.Length, ImpImp4.ToString.IndexOf(",") + 2))
                     If UBound(Split(ImpImp4S, ",", -1, CompareMethod.Binary)) = 1 Then
                         If ImpImp4.ToString.LastIndexOf(",") = ImpImp4.ToString.Length - 2 Then
                             NSpazi = 10
@@ -435,7 +435,7 @@ Partial Public Class zModRicevutaFiscale
                     e.Graphics.DrawString(ImpImp4 & Accodamento, fntngr, System.Drawing.Brushes.Black, 210 - Int(ImpImp4S.ToString.Length) * 5 + NSpazi, 939)
                     IVAImp4 = (ImpImp4 - Sconto4) / 100 * FIVA4
                     IVAImp4 = Math.Round(IVAImp4, 2, MidpointRounding.AwayFromZero)
-                    IVAImp4S = IVAImp4.ToString.Substring(0, IVAImp4.ToString.IndexOf(",") + 2)
+                    IVAImp4S = IVAImp4.ToString.Substring(0, If(IVAImp4.ToString.IndexOf(",") < 0, IVAImp4.ToString.Length, IVAImp4.ToString.IndexOf(",") + 2))
                     If UBound(Split(CStr(IVAImp4), ",", -1, CompareMethod.Binary)) = 1 Then
                         If IVAImp4.ToString.LastIndexOf(",") = IVAImp4.ToString.Length - 2 Then
                             NSpazi = 10
@@ -456,7 +456,7 @@ Partial Public Class zModRicevutaFiscale
 
             'sconto totale
             ScontoTotale = Sconto1 + Sconto2 + Sconto3 + Sconto4
-            ScontoTotaleS = ScontoTotale.ToString.Substring(0, ScontoTotale.ToString.IndexOf(",") + 2)
+            ScontoTotaleS = ScontoTotale.ToString.Substring(0, If(ScontoTotale.ToString.IndexOf(",") < 0, ScontoTotale.ToString.Length, ScontoTotale.ToString.IndexOf(",") + 2))
             If UBound(Split(CStr(ScontoTotale), ",", -1, CompareMethod.Binary)) = 1 Then
                 If ScontoTotale.ToString.LastIndexOf(",") = ScontoTotale.ToString.Length - 2 Then
                     NSpazi = 10
@@ -475,7 +475,7 @@ Partial Public Class zModRicevutaFiscale
 
             'imponibile totale
             ImpTotale = ImpImp1 + ImpImp2 + ImpImp3 + ImpImp4
-            ImpTotaleS = ImpTotale.ToString.Substring(0, ImpTotale.ToString.IndexOf(",") + 2)
+            ImpTotaleS = ImpTotale.ToString.Substring(0, If(ImpTotale.ToString.IndexOf(",") < 0, ImpTotale.ToString.Length, ImpTotale.ToString.IndexOf(",") + 2))
             If UBound(Split(CStr(ImpTotale), ",", -1, CompareMethod.Binary)) = 1 Then
                 If ImpTotale.ToString.LastIndexOf(",") = ImpTotale.ToString.Length - 2 Then
                     NSpazi = 10
@@ -494,7 +494,7 @@ Partial Public Class zModRicevutaFiscale
 
             'imponibile netto con le spese
             ImpNetto = ImpTotale - ScontoTotale + If(TextBox15.Text = "", 0, TextBox15.Text * 1) + If(TextBox16.Text = "", 0, TextBox16.Text * 1) + If(TextBox17.Text = "", 0, TextBox17.Text * 1)
-            ImpNettoS = ImpNetto.ToString.Substring(0, ImpNetto.ToString.IndexOf(",") + 2)
+            ImpNettoS = ImpNetto.ToString.Substring(0, If(ImpNetto.ToString.IndexOf(",") < 0, ImpNetto.ToString.Length, ImpNetto.ToString.IndexOf(",") + 2))
             If UBound(Split(CStr(ImpNetto), ",", -1, CompareMethod.Binary)) = 1 Then
                 If ImpNetto.ToString.LastIndexOf(",") = ImpNetto.ToString.Length - 2 Then
                     NSpazi = 10
@@ -513,7 +513,7 @@ Partial Public Class zModRicevutaFiscale
 
             'iva totale
             IVATotale = IVAImp1 + IVAImp2 + IVAImp3 + IVAImp4
-            IvaTotaleS = IVATotale.ToString.Substring(0, IVATotale.ToString.IndexOf(",") + 2)
+            IvaTotaleS = IVATotale.ToString.Substring(0, If(IVATotale.ToString.IndexOf(",") < 0, IVATotale.ToString.Length, IVATotale.ToString.IndexOf(",") + 2))
             If UBound(Split(CStr(IVATotale), ",", -1, CompareMethod.Binary)) = 1 Then
                 If IVATotale.ToString.LastIndexOf(",") = IVATotale.ToString.Length - 2 Then
                     NSpazi = 10
@@ -637,6 +637,7 @@ Errore:
         Else
 
         End If
+        fnt.Dispose() : fntngr.Dispose() : fntngrB.Dispose() : fntngrBN.Dispose() : fnttitolo.Dispose() : fntsottotitolo.Dispose()
     End Sub
 
 End Class
