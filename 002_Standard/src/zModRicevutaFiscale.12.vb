@@ -220,7 +220,7 @@ Partial Public Class zModRicevutaFiscale
                 If A = ENDC - 1 Then
 
                     'IVA PER SINGOLO IMPONIBILE
-                    Dim arrottamentoiva1 As String = iprezzo.ToString.Substring(0, iprezzo.ToString.IndexOf(",") + 2)
+                    Dim arrottamentoiva1 As String = iprezzo.ToString.Substring(0, If(iprezzo.ToString.IndexOf(",") < 0, iprezzo.ToString.Length, iprezzo.ToString.IndexOf(",") + 2))
                     If UBound(Split(iprezzo, ",")) = 1 Then
                         If iprezzo.ToString.LastIndexOf(",") = iprezzo.ToString.Length - 2 Then
                             x = 10
@@ -247,7 +247,7 @@ Partial Public Class zModRicevutaFiscale
                     e.Graphics.DrawString(totiva & ",00", f1, Brushes.Black, 300 - Int(totiva.ToString.Length) * 5 + x, 873)
 
                     'CASO 2
-                    Dim arrottamentoiva2 As String = iprezzo2.ToString.Substring(0, iprezzo2.ToString.IndexOf(",") + 2)
+                    Dim arrottamentoiva2 As String = iprezzo2.ToString.Substring(0, If(iprezzo2.ToString.IndexOf(",") < 0, iprezzo2.ToString.Length, iprezzo2.ToString.IndexOf(",") + 2))
                     If UBound(Split(iprezzo2, ",")) = 1 Then
                         If iprezzo2.ToString.LastIndexOf(",") = iprezzo2.ToString.Length - 2 Then
                             x = 10
@@ -270,7 +270,7 @@ Partial Public Class zModRicevutaFiscale
                     sommaiva1 = (iprezzo2 - iprezzototFiva2) / 100 * FIVA2
                     sommaiva1 = Math.Round(sommaiva1, 2, MidpointRounding.AwayFromZero)
 
-                    Dim arrottamentoiva3 As String = sommaiva1.ToString.Substring(0, sommaiva1.ToString.IndexOf(",") + 2)
+                    Dim arrottamentoiva3 As String = sommaiva1.ToString.Substring(0, If(sommaiva1.ToString.IndexOf(",") < 0, sommaiva1.ToString.Length, sommaiva1.ToString.IndexOf(",") + 2))
                     If UBound(Split(sommaiva1, ",")) = 1 Then
                         If sommaiva1.ToString.LastIndexOf(",") = sommaiva1.ToString.Length - 2 Then
                             x = 10
@@ -288,7 +288,7 @@ Partial Public Class zModRicevutaFiscale
                     e.Graphics.DrawString(sommaiva1 & y, f1, Brushes.Black, 300 - Int(arrottamentoiva3.ToString.Length) * 5 + x, 895)
 
                     'CASO 3
-                    Dim arrottamentoiva5 As String = iprezzo3.ToString.Substring(0, iprezzo3.ToString.IndexOf(",") + 2)
+                    Dim arrottamentoiva5 As String = iprezzo3.ToString.Substring(0, If(iprezzo3.ToString.IndexOf(",") < 0, iprezzo3.ToString.Length, iprezzo3.ToString.IndexOf(",") + 2))
                     If UBound(Split(iprezzo3, ",")) = 1 Then
                         If iprezzo3.ToString.LastIndexOf(",") = iprezzo3.ToString.Length - 2 Then
                             x = 10
@@ -309,7 +309,7 @@ Partial Public Class zModRicevutaFiscale
                     sommaiva2 = (iprezzo3 - iprezzototFiva3) / 100 * FIVA3
                     sommaiva2 = Math.Round(sommaiva2, 2, MidpointRounding.AwayFromZero)
 
-                    Dim arrottamentoiva6 As String = sommaiva2.ToString.Substring(0, sommaiva2.ToString.IndexOf(",") + 2)
+                    Dim arrottamentoiva6 As String = sommaiva2.ToString.Substring(0, If(sommaiva2.ToString.IndexOf(",") < 0, sommaiva2.ToString.Length, sommaiva2.ToString.IndexOf(",") + 2))
                     If UBound(Split(sommaiva2, ",")) = 1 Then
                         If sommaiva2.ToString.LastIndexOf(",") = sommaiva2.ToString.Length - 2 Then
                             x = 10
@@ -327,7 +327,7 @@ Partial Public Class zModRicevutaFiscale
                     e.Graphics.DrawString(sommaiva2 & y, f1, Brushes.Black, 300 - Int(arrottamentoiva6.ToString.Length) * 5 + x, 917)
 
                     'CASO 4
-                    Dim arrottamentoiva7 As String = iprezzo4.ToString.Substring(0, iprezzo4.ToString.IndexOf(",") + 2)
+                    Dim arrottamentoiva7 As String = iprezzo4.ToString.Substring(0, If(iprezzo4.ToString.IndexOf(",") < 0, iprezzo4.ToString.Length, iprezzo4.ToString.IndexOf(",") + 2))
                     If UBound(Split(arrottamentoiva7, ",")) = 1 Then
                         If iprezzo4.ToString.LastIndexOf(",") = iprezzo4.ToString.Length - 2 Then
                             x = 10
@@ -348,7 +348,7 @@ Partial Public Class zModRicevutaFiscale
                     sommaiva3 = (iprezzo4 - iprezzototFiva4) / 100 * FIVA4
                     sommaiva3 = Math.Round(sommaiva3, 2, MidpointRounding.AwayFromZero)
 
-                    Dim arrottamentoiva8 As String = sommaiva3.ToString.Substring(0, sommaiva3.ToString.IndexOf(",") + 2)
+                    Dim arrottamentoiva8 As String = sommaiva3.ToString.Substring(0, If(sommaiva3.ToString.IndexOf(",") < 0, sommaiva3.ToString.Length, sommaiva3.ToString.IndexOf(",") + 2))
                     If UBound(Split(sommaiva3, ",")) = 1 Then
                         If sommaiva3.ToString.LastIndexOf(",") = sommaiva3.ToString.Length - 2 Then
                             x = 10
@@ -372,7 +372,7 @@ Partial Public Class zModRicevutaFiscale
 
             'somma iva P1
             totpagamento = iprezzototFiva1 + iprezzototFiva2 + iprezzototFiva3 + iprezzototFiva4
-            Dim arrottamentoiva10 As String = totpagamento.ToString.Substring(0, totpagamento.ToString.IndexOf(",") + 2)
+            Dim arrottamentoiva10 As String = totpagamento.ToString.Substring(0, If(totpagamento.ToString.IndexOf(",") < 0, totpagamento.ToString.Length, totpagamento.ToString.IndexOf(",") + 2))
             If UBound(Split(totpagamento, ",")) = 1 Then
                 If totpagamento.ToString.LastIndexOf(",") = totpagamento.ToString.Length - 2 Then
                     x = 10
@@ -392,7 +392,7 @@ Partial Public Class zModRicevutaFiscale
 
             'IVA TOTALE
             Dim imponibile As Object = iprezzo + iprezzo2 + iprezzo3 + iprezzo4
-            Y1 = imponibile.ToString.Substring(0, imponibile.ToString.IndexOf(",") + 2)
+            Y1 = imponibile.ToString.Substring(0, If(imponibile.ToString.IndexOf(",") < 0, imponibile.ToString.Length, imponibile.ToString.IndexOf(",") + 2))
             If UBound(Split(imponibile, ",")) = 1 Then
                 If imponibile.ToString.LastIndexOf(",") = imponibile.ToString.Length - 2 Then
                     x = 10
@@ -414,7 +414,7 @@ Partial Public Class zModRicevutaFiscale
             ' The instalment boxes are converted to numbers by "* 1". Empty or non-numeric
             ' text fails the conversion and jumps to ErrorHandler.
             totefat1 = imponibile - totpagamento + ((TextBox15.Text) * 1) + ((TextBox16.Text) * 1) + ((TextBox17.Text) * 1)
-            Y2 = (totefat1).ToString.Substring(0, totefat1.ToString.IndexOf(",") + 2)
+            Y2 = (totefat1).ToString.Substring(0, If(totefat1.ToString.IndexOf(",") < 0, totefat1.ToString.Length, totefat1.ToString.IndexOf(",") + 2))
             If UBound(Split(totefat1, ",")) = 1 Then
                 If totefat1.ToString.LastIndexOf(",") = totefat1.ToString.Length - 2 Then
                     x = 10
@@ -436,7 +436,7 @@ Partial Public Class zModRicevutaFiscale
             ' This is the sum of the computed taxes; the FIVA1 rate adds zero.
             totnetto = totiva + sommaiva1 + sommaiva2 + sommaiva3
 
-            Dim totnetto1 As String = totnetto.ToString.Substring(0, totnetto.ToString.IndexOf(",") + 2)
+            Dim totnetto1 As String = totnetto.ToString.Substring(0, If(totnetto.ToString.IndexOf(",") < 0, totnetto.ToString.Length, totnetto.ToString.IndexOf(",") + 2))
             If UBound(Split(totnetto, ",")) = 1 Then
                 If totnetto.ToString.LastIndexOf(",") = totnetto.ToString.Length - 2 Then
                     x = 10
@@ -541,6 +541,7 @@ Partial Public Class zModRicevutaFiscale
             objConnection.Close()
         End If
 ErrorHandler:
+        f.Dispose() : f1.Dispose() : f11.Dispose() : f2.Dispose() : f3.Dispose() : fdati.Dispose()
         'ERROR HANDLING 
         If Err.Number <> 0 Then
             If rstcassa IsNot Nothing AndAlso Not rstcassa.IsClosed Then rstcassa.Close()
