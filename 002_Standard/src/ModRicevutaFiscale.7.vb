@@ -56,6 +56,7 @@ Partial Public Class ModRicevutaFiscale
 ' Reached on success too; a zero Err().Number means the code above fell through normally.
 errore:
         If Err().Number <> 0 Then
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" + Err().Number.ToString + " in Form " + Me.Name.ToString + _
                  ControlChars.CrLf + "Contattare il Fornitore del Software per segnalare l'errore.")
             ' Hours and minutes are not zero-padded, so 9:05 is logged as 9:5.
@@ -271,6 +272,7 @@ errore:
 
 errore:
         If Err().Number <> 0 Then
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" + Err().Number.ToString + " in Form " + Me.Name.ToString + _
                  ControlChars.CrLf + "Contattare il Fornitore del Software per segnalare l'errore.")
             IO.File.AppendAllText(Application.StartupPath & "\Error.log", Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err().Number & " Line:" & Err().Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err().Description & ControlChars.CrLf)
@@ -403,6 +405,7 @@ errore:
         If objConnection.State = ConnectionState.Open Then objConnection.Close()
 errore:
         If Err().Number <> 0 Then
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" + Err().Number.ToString + " in Form " + Me.Name.ToString + _
                  ControlChars.CrLf + "Contattare il Fornitore del Software per segnalare l'errore.")
             IO.File.AppendAllText(Application.StartupPath & "\Error.log", Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err().Number & " Line:" & Err().Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err().Description & ControlChars.CrLf)
