@@ -101,6 +101,7 @@ Partial Public Class zModRicevutaFiscale
         Exit Sub
 Err_:
         If Err.Number <> 0 Then
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString() & " in Form " & Me.Name.ToString() & vbNewLine & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim sPath As String
             sPath = Application.StartupPath & "\" & "Error.log"
@@ -150,6 +151,7 @@ Err_:
         Exit Sub
 Err_:
         If Err.Number <> 0 Then
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString() & " in Form " & Me.Name.ToString() & vbNewLine & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim sPath As String
             sPath = Application.StartupPath & "\" & "Error.log"
@@ -235,6 +237,7 @@ Err_:
         Exit Sub
 Err_:
         If Err.Number <> 0 Then
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString() & " in Form " & Me.Name.ToString() & vbNewLine & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim sPath As String
             sPath = Application.StartupPath & "\" & "Error.log"
