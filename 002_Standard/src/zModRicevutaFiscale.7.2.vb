@@ -51,6 +51,7 @@ Partial Public Class zModRicevutaFiscale
         Exit Sub
 ERRORE:
         If Err.Number Then
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim FileLog As String = Application.StartupPath + "\Error.log"
             IO.File.AppendAllText(FileLog, DateTime.Now.Day.ToString & "/" & System.DateTime.Now.Month.ToString() & "/" & System.DateTime.Now.Year.ToString() & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - " _
@@ -110,6 +111,7 @@ ERRORE:
         Exit Sub
 ERRORE:
         If Err.Number Then
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim FileLog As String = Application.StartupPath + "\Error.log"
             IO.File.AppendAllText(FileLog, DateTime.Now.Day.ToString & "/" & System.DateTime.Now.Month.ToString() & "/" & System.DateTime.Now.Year.ToString() & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - " _
