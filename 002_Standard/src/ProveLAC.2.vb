@@ -94,6 +94,7 @@ Partial Public Class ProveLAC
 
             Dim objReader2 As OleDbDataReader
             objReader2 = objCommand2.ExecuteReader()
+            Try
             ' If more than one row matches, only the first one returned is shown.
             objReader2.Read()
 
@@ -120,6 +121,12 @@ Partial Public Class ProveLAC
             TextBox52.Text = objReader2(19)
             TextBox86.Text = objReader2(20)
             TextBox73.Text = objReader2(21)
+            Finally
+                objReader2.Close()
+                If objConnection.State = ConnectionState.Open Then
+                    objConnection.Close()
+                End If
+            End Try
         Else
             ' Defaults for a page with no stored row follow the column order above. Columns 3, 4,
             ' 11 to 13, 20 and 21 start empty. The others start at "0,00", written with a comma as
@@ -185,6 +192,7 @@ Partial Public Class ProveLAC
 
             Dim objReader2 As OleDbDataReader
             objReader2 = objCommand2.ExecuteReader()
+            Try
             objReader2.Read()
 
             'Popolo TextBox
@@ -208,6 +216,12 @@ Partial Public Class ProveLAC
             TextBox20.Text = objReader2(19)
             TextBox10.Text = objReader2(20)
             TextBox21.Text = objReader2(21)
+            Finally
+                objReader2.Close()
+                If objConnection.State = ConnectionState.Open Then
+                    objConnection.Close()
+                End If
+            End Try
         Else
             ' Same empty and "0,00" pattern as trial 1, by column position.
             TextBox3.Text = ""
@@ -268,6 +282,7 @@ Partial Public Class ProveLAC
 
             Dim objReader2 As OleDbDataReader
             objReader2 = objCommand2.ExecuteReader()
+            Try
             objReader2.Read()
 
             'Popolo TextBox
@@ -292,6 +307,12 @@ Partial Public Class ProveLAC
             TextBox41.Text = objReader2(19)
             TextBox31.Text = objReader2(20)
             TextBox42.Text = objReader2(21)
+            Finally
+                objReader2.Close()
+                If objConnection.State = ConnectionState.Open Then
+                    objConnection.Close()
+                End If
+            End Try
         Else
             ' Same empty and "0,00" pattern as trial 1, by column position.
             TextBox24.Text = ""
@@ -353,6 +374,7 @@ Partial Public Class ProveLAC
 
             Dim objReader2 As OleDbDataReader
             objReader2 = objCommand2.ExecuteReader()
+            Try
             objReader2.Read()
 
             'Popolo TextBox
@@ -377,6 +399,12 @@ Partial Public Class ProveLAC
             TextBox77.Text = objReader2(19)
             TextBox54.Text = objReader2(20)
             TextBox78.Text = objReader2(21)
+            Finally
+                objReader2.Close()
+                If objConnection.State = ConnectionState.Open Then
+                    objConnection.Close()
+                End If
+            End Try
         Else
             ' Same empty and "0,00" pattern as trial 1, by column position.
             TextBox45.Text = ""
@@ -440,6 +468,7 @@ Partial Public Class ProveLAC
 
             Dim objReader2 As OleDbDataReader
             objReader2 = objCommand2.ExecuteReader()
+            Try
             objReader2.Read()
 
             'Popolo TextBox
@@ -464,6 +493,12 @@ Partial Public Class ProveLAC
             TextBox104.Text = objReader2(19)
             TextBox94.Text = objReader2(20)
             TextBox105.Text = objReader2(21)
+            Finally
+                objReader2.Close()
+                If objConnection.State = ConnectionState.Open Then
+                    objConnection.Close()
+                End If
+            End Try
         Else
             ' Same empty and "0,00" pattern as trial 1, by column position.
             TextBox81.Text = ""
