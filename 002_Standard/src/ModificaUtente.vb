@@ -127,6 +127,11 @@ ERRORI:
             objConnection.Close()
             Exit Sub
         End If
+        If TextBox3.TextLength < 8 Then
+            TextBox8.Text = "La Password deve essere composta da almeno 8 caratteri."
+            objConnection.Close()
+            Exit Sub
+        End If
         SQL = "SELECT Nome FROM Utente2 WHERE ID=1"
         objCommandNome = New Data.OleDb.OleDbCommand(SQL, objConnection)
         objDataReaderNome = objCommandNome.ExecuteReader()
@@ -196,7 +201,7 @@ ERRORI:
         ComboBox1.Text = ComboBox1.Text.Replace("'", "''")
         TextBox1.Text = TextBox1.Text.Replace("'", "''")
         TextBox2.Text = TextBox2.Text.Replace("'", "''")
-        SQL = "INSERT INTO Operazioni (Data,Ora,Testo,Utente) VALUES ('" & Now.Date & "','" & Now.Hour & ":" & Now.Minute & "','Modificato l''Utente: " & ComboBox2.Text & " in " & TextBox1.Text & " con il ruolo di " & ComboBox1.Text & "','" & NomeUTENTE.Replace("'", "''") & "');"
+        SQL = "INSERT INTO Operazioni (Data,Ora,Testo,Utente) VALUES ('" & Now.Date & "','" & Now.Hour & ":" & Now.Minute & "','Modificato l''Utente: " & ComboBox2.Text.Replace("'", "''") & " in " & TextBox1.Text & " con il ruolo di " & ComboBox1.Text & "','" & NomeUTENTE.Replace("'", "''") & "');"
         Dim objCommand2 As New OleDbCommand(SQL, objConnection)
         Dim dr2 As OleDbDataAdapter
         dr2 = objCommand2.ExecuteScalar
@@ -211,6 +216,9 @@ ERRORI:
         TextBox8.Text = "Dati Modificati"
 ERRORI:
         If Err.Number <> 0 Then
+            If objConnection.State <> ConnectionState.Closed Then
+                objConnection.Close()
+            End If
             Dim STRINGAERRORE As String
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Name.ToString & vbNewLine & "Contattare il Fornitore del Software per segnalare l'errore.")
             STRINGAERRORE = Application.StartupPath & "\" & "Error.log"
@@ -393,6 +401,9 @@ ERRORI:
         End If
 ERRORI:
         If Err.Number <> 0 Then
+            If objConnection.State <> ConnectionState.Closed Then
+                objConnection.Close()
+            End If
             Dim STRINGAERRORE As String
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Name.ToString & vbNewLine & "Contattare il Fornitore del Software per segnalare l'errore.")
             STRINGAERRORE = Application.StartupPath & "\" & "Error.log"
