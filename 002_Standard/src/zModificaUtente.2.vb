@@ -220,6 +220,7 @@ fineerrata9:
         Exit Sub
 fineerrata11:
         If Err.Number <> 0 Then
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" + Err.Number.ToString + " in Form " + Me.Name.ToString + vbCrLf + "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim FILE_NAME As String
             FILE_NAME = Application.StartupPath & "\Error.log"
@@ -458,6 +459,7 @@ fineerrata11:
 fineerrata12:
         If Err.Number <> 0 Then
             If reader IsNot Nothing AndAlso Not reader.IsClosed Then reader.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" + Err.Number.ToString + " in Form " + Me.Name.ToString + vbCrLf + "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim FILE_NAME As String
             FILE_NAME = Application.StartupPath & "\Error.log"
