@@ -19,7 +19,7 @@ Public Class zNumerazioniDateContabilità
     Dim Documento As String = ""
     Dim ClienteDocumento As String = ""
 
-    Dim MeseM As String = "" : Dim GiornoM As String = "" : Dim NumeroM As String = "" : Dim NumerazioneM As String = "" : Dim IDM As Integer = 0
+    Dim MeseM As String = "" : Dim AnnoM As String = "" : Dim GiornoM As String = "" : Dim NumeroM As String = "" : Dim NumerazioneM As String = "" : Dim IDM As Integer = 0
     Private Sub NumerazioniDateContabilità_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
     End Sub
@@ -58,6 +58,7 @@ Public Class zNumerazioniDateContabilità
     Private Sub RadioButton1_CheckedChanged(sender As Object, e As EventArgs) Handles RadioButton1.CheckedChanged
         If RadioButton1.Checked = True Then
             Documento = "Fatture"
+            IDM = 0
             ClienteDocumento = "ClienteFattura"
             ' The designer checks RadioButton1, so this handler also runs while the form is being
             ' built. That sets Documento and ClienteDocumento before any search, and the Visible
@@ -71,6 +72,7 @@ Public Class zNumerazioniDateContabilità
     Private Sub RadioButton2_CheckedChanged(sender As Object, e As EventArgs) Handles RadioButton2.CheckedChanged
         If RadioButton2.Checked = True Then
             Documento = "DDT"
+            IDM = 0
             ClienteDocumento = "ClienteDDT"
             If Me.Visible = True Then
                 ricerca()
@@ -196,6 +198,7 @@ Public Class zNumerazioniDateContabilità
     Private Sub DataGridView4_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles DataGridView4.CellClick
         IDM = DataGridView4(0, DataGridView4.CurrentRow.Index).Value
         TextBox1.Text = DataGridView4(1, DataGridView4.CurrentRow.Index).Value
+        AnnoM = TextBox1.Text
         TextBox2.Text = DataGridView4(2, DataGridView4.CurrentRow.Index).Value
         ' MeseM, GiornoM, NumeroM and NumerazioneM keep the values as loaded. The confirmation
         ' message then shows the old document even after the text boxes are edited.
@@ -217,7 +220,7 @@ Public Class zNumerazioniDateContabilità
         'modifica
         If IDM <> 0 Then
             If controllovalori() = True Then
-                If MsgBox("Modificare " & Documento & " N°" & NumeroM & " " & NumerazioneM & " del " & GiornoM & "/" & MeseM & "/" & TextBox1.Text & " con i nuovi dati selezionati?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
+                If MsgBox("Modificare " & Documento & " N°" & NumeroM & " " & NumerazioneM & " del " & GiornoM & "/" & MeseM & "/" & AnnoM & " con i nuovi dati selezionati?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                     modifica()
                     ' Searching again reloads the grid with the saved values. Open invoice or DDT
                     ' lists are refreshed so they do not show the old number.
