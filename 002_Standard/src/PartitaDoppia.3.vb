@@ -138,7 +138,7 @@ Partial Public Class PartitaDoppia
         If objConnection.State = ConnectionState.Open Then
             objConnection.Close()
         End If
-        ComboBox2.SelectedIndex = ComboBox2.SelectionStart
+        If ComboBox2.Items.Count > 0 Then ComboBox2.SelectedIndex = 0
     End Sub
     Private Sub RiempiComboRag()
 
