@@ -661,12 +661,20 @@ stampadati:
             NumPagParziale = NumPagParziale + 1
         End If
 
+        fontINTESTAZIONE.Dispose() : fontTESTO.Dispose() : fontBelli.Dispose() : fontTesto2.Dispose() : fontTITOLO.Dispose() : fontTESTO3.Dispose()
         If objConnection.State = ConnectionState.Open Then objConnection.Close()
 
 
         Exit Sub
 
 gestErrore:
+        e.HasMorePages = False
+        STARTC = 0
+        ENDC = 0
+        NumPagParziale = 1
+        RIGHEfatte = 0
+        fontINTESTAZIONE.Dispose() : fontTESTO.Dispose() : fontBelli.Dispose() : fontTesto2.Dispose() : fontTITOLO.Dispose() : fontTESTO3.Dispose()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
         MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & Chr(13) & Chr(10) & "Contattare il Fornitore del Software per segnalare l'errore.")
         Dim pathapp As String = Application.StartupPath & "\Error.log"
         IO.File.AppendAllText(pathapp, Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & Chr(13) & Chr(10))
