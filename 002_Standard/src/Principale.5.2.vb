@@ -47,6 +47,8 @@ Partial Public Class Principale
             End If
         Catch ex As Exception
 
+        Finally
+            If objConnection2.State = ConnectionState.Open Then objConnection2.Close()
         End Try
 
     End Sub
@@ -187,6 +189,8 @@ Partial Public Class Principale
             Return RisultatoOK
         Catch ex As Exception
             Return 0
+        Finally
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
         End Try
     End Function
 
@@ -220,6 +224,8 @@ Partial Public Class Principale
             Return RisultatoOK
         Catch ex As Exception
             Return 0
+        Finally
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
         End Try
     End Function
 
@@ -248,6 +254,8 @@ Partial Public Class Principale
 
         Catch ex As Exception
 
+        Finally
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
         End Try
 
     End Sub
