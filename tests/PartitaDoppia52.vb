@@ -24,6 +24,26 @@ Public Class PartitaDoppia52
         Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
     End Sub
 
+    ' Partita Doppia opened on a receipt whose customer row is the placeholder 'Nessun Dato' (no VAT
+    ' number, no tax code), beside the shop's till account: the receipt gets an account of its own.
+    <Test>
+    Public Sub PartitaDoppiaRicevutaSenzaDatiCliente()
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Try
+            Sqlite("Database.mdb", Fatture.UnaRicevuta.Replace("(1,'','Verdi','Anna','','','','','','VRDNNA','','','CN')", "(1,'Nessun Dato','','','','','','','','','','','R')") &
+                   "INSERT INTO ContiPD (Descrizione,Piva,CODFISC,IBAN,TIPOLOGIA,IDRag,IDSRag) VALUES ('Cassa negozio','','','','Cassa',0,0);")
+            Premi(principale, "ToolStripMenuItem36")
+            Dim form As Form = Modulo("PartitaDoppia")
+            Attendi(Function() form.Visible)
+            Assert.IsEmpty(messaggi)
+        Finally
+            Esci(principale)
+        End Try
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+        Assert.AreEqual("Cassa negozio|Cassa" & vbLf & "Nessun Dato|Cliente", Sqlite("Database.mdb", "SELECT Descrizione,TIPOLOGIA FROM ContiPD ORDER BY ID"))
+    End Sub
+
     ' Prima Nota Libera opened on two clients entered without a VAT number: both are listed.
     <Test>
     Public Sub PrimaNotaClientiSenzaPartitaIva()
