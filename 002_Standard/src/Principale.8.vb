@@ -47,6 +47,8 @@ Partial Public Class Principale
             If con.State = ConnectionState.Open Then
                 con.Close()
             End If
+        Finally
+            con.Close()
         End Try
     End Sub
     ''' <summary>
@@ -92,6 +94,8 @@ Partial Public Class Principale
             If con.State = ConnectionState.Open Then
                 con.Close()
             End If
+        Finally
+            con.Close()
         End Try
     End Sub
     ''' <summary>
@@ -133,6 +137,8 @@ Partial Public Class Principale
             If con.State = ConnectionState.Open Then
                 con.Close()
             End If
+        Finally
+            con.Close()
         End Try
     End Sub
     ''' <summary>
@@ -174,6 +180,8 @@ Partial Public Class Principale
             If con.State = ConnectionState.Open Then
                 con.Close()
             End If
+        Finally
+            con.Close()
         End Try
     End Sub
     ''' <summary>
@@ -215,6 +223,8 @@ Partial Public Class Principale
             If con.State = ConnectionState.Open Then
                 con.Close()
             End If
+        Finally
+            con.Close()
         End Try
     End Sub
     ''' <summary>
@@ -253,6 +263,8 @@ Partial Public Class Principale
             If con.State = ConnectionState.Open Then
                 con.Close()
             End If
+        Finally
+            con.Close()
         End Try
     End Sub
     ''' <summary>
@@ -293,6 +305,8 @@ Partial Public Class Principale
             If con.State = ConnectionState.Open Then
                 con.Close()
             End If
+        Finally
+            con.Close()
         End Try
     End Sub
     ''' <summary>
@@ -334,6 +348,8 @@ Partial Public Class Principale
             If con.State = ConnectionState.Open Then
                 con.Close()
             End If
+        Finally
+            con.Close()
         End Try
     End Sub
     ''' <summary>
@@ -375,6 +391,8 @@ Partial Public Class Principale
             If con.State = ConnectionState.Open Then
                 con.Close()
             End If
+        Finally
+            con.Close()
         End Try
     End Sub
     ''' <summary>
@@ -457,7 +475,7 @@ Partial Public Class Principale
                     ' Only the first matching sale is read, and column 1 of StoricoListaVendite is
                     ' taken as its document ID. If no sale matches, Read returns False and reading
                     ' column 1 throws; since this runs inside the Catch block, that exception
-                    ' leaves the method with the connection still open.
+                    ' leaves the method, and the Finally below closes the connection.
                     rs2.Read()
                     lastIDDocumento = rs2(1)
                     rs2.Close()
@@ -481,6 +499,8 @@ Partial Public Class Principale
             If con.State = ConnectionState.Open Then
                 con.Close()
             End If
+        Finally
+            con.Close()
         End Try
     End Sub
     ''' <summary>
@@ -522,6 +542,8 @@ Partial Public Class Principale
             If con.State = ConnectionState.Open Then
                 con.Close()
             End If
+        Finally
+            con.Close()
         End Try
     End Sub
     ''' <summary>
@@ -563,6 +585,8 @@ Partial Public Class Principale
             If con.State = ConnectionState.Open Then
                 con.Close()
             End If
+        Finally
+            con.Close()
         End Try
     End Sub
 End Class
