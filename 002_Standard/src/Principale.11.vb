@@ -49,6 +49,8 @@ Partial Public Class Principale
             Dim Adapter As OleDbDataAdapter = Command.ExecuteScalar
 
             If Conn.State = ConnectionState.Open Then Conn.Close()
+        Finally
+            If Conn.State = ConnectionState.Open Then Conn.Close()
         End Try
 
     End Sub
@@ -87,6 +89,8 @@ Partial Public Class Principale
             Dim Adapter As OleDbDataAdapter = Command.ExecuteScalar
 
             If Conn.State = ConnectionState.Open Then Conn.Close()
+        Finally
+            If Conn.State = ConnectionState.Open Then Conn.Close()
         End Try
 
     End Sub
@@ -118,6 +122,8 @@ Partial Public Class Principale
             Dim Command As New OleDbCommand(strQuery, Conn)
             Dim Adapter As OleDbDataAdapter = Command.ExecuteScalar
 
+            If Conn.State = ConnectionState.Open Then Conn.Close()
+        Finally
             If Conn.State = ConnectionState.Open Then Conn.Close()
         End Try
 
@@ -155,6 +161,8 @@ Partial Public Class Principale
             Dim CommandV As New OleDbCommand(strQuery, Conn)
             Dim AdapterV As OleDbDataAdapter = CommandV.ExecuteScalar
             If Conn.State = ConnectionState.Open Then Conn.Close()
+        Finally
+            If Conn.State = ConnectionState.Open Then Conn.Close()
         End Try
 
     End Sub
@@ -187,6 +195,8 @@ Partial Public Class Principale
             Dim Command As New OleDbCommand(strQuery, Conn)
             Dim Adapter As OleDbDataAdapter = Command.ExecuteScalar
 
+            If Conn.State = ConnectionState.Open Then Conn.Close()
+        Finally
             If Conn.State = ConnectionState.Open Then Conn.Close()
         End Try
 
@@ -232,6 +242,8 @@ Partial Public Class Principale
             Dim CommandV As New OleDbCommand(strQuery, Conn)
             Dim AdapterV As OleDbDataAdapter = CommandV.ExecuteScalar
             If Conn.State = ConnectionState.Open Then Conn.Close()
+        Finally
+            If Conn.State = ConnectionState.Open Then Conn.Close()
         End Try
 
     End Sub
@@ -265,6 +277,8 @@ Partial Public Class Principale
             Dim Command As New OleDbCommand(strQuery, Conn)
             Dim Adapter As OleDbDataAdapter = Command.ExecuteScalar
 
+            If Conn.State = ConnectionState.Open Then Conn.Close()
+        Finally
             If Conn.State = ConnectionState.Open Then Conn.Close()
         End Try
 
@@ -308,6 +322,8 @@ Partial Public Class Principale
             Dim CommandV As New OleDbCommand(strQuery, Conn)
             Dim AdapterV As OleDbDataAdapter = CommandV.ExecuteScalar
             If Conn.State = ConnectionState.Open Then Conn.Close()
+        Finally
+            If Conn.State = ConnectionState.Open Then Conn.Close()
         End Try
 
     End Sub
@@ -341,6 +357,8 @@ Partial Public Class Principale
             Dim Command As New OleDbCommand(strQuery, Conn)
             Dim Adapter As OleDbDataAdapter = Command.ExecuteScalar
 
+            If Conn.State = ConnectionState.Open Then Conn.Close()
+        Finally
             If Conn.State = ConnectionState.Open Then Conn.Close()
         End Try
 
@@ -381,6 +399,8 @@ Partial Public Class Principale
             Dim CommandV As New OleDbCommand(strQuery, Conn)
             Dim AdapterV As OleDbDataAdapter = CommandV.ExecuteScalar
             If Conn.State = ConnectionState.Open Then Conn.Close()
+        Finally
+            If Conn.State = ConnectionState.Open Then Conn.Close()
         End Try
 
     End Sub
@@ -414,6 +434,8 @@ Partial Public Class Principale
             Dim Command As New OleDbCommand(strQuery, Conn)
             Dim Adapter As OleDbDataAdapter = Command.ExecuteScalar
 
+            If Conn.State = ConnectionState.Open Then Conn.Close()
+        Finally
             If Conn.State = ConnectionState.Open Then Conn.Close()
         End Try
 
@@ -459,7 +481,7 @@ Partial Public Class Principale
             Dim AdapterB As OleDbDataAdapter = CommandB.ExecuteScalar
 
             ' Table20 and StatCli must both exist. If either alter fails, the exception leaves the
-            ' method, the steps after it are skipped, and the connection stays open.
+            ' method and the steps after it are skipped.
             strQuery = "alter table Table20 alter CampoN1 double"
             Dim CommandP As New OleDbCommand(strQuery, Conn)
             Dim AdapterP As OleDbDataAdapter = CommandP.ExecuteScalar
@@ -467,6 +489,8 @@ Partial Public Class Principale
             strQuery = "alter table StatCli alter Qta double"
             Dim CommandC2 As New OleDbCommand(strQuery, Conn)
             Dim AdapterC2 As OleDbDataAdapter = CommandC2.ExecuteScalar
+            If Conn.State = ConnectionState.Open Then Conn.Close()
+        Finally
             If Conn.State = ConnectionState.Open Then Conn.Close()
         End Try
 
@@ -517,6 +541,8 @@ Partial Public Class Principale
             Dim CommandC2 As New OleDbCommand(strQuery, Conn)
             Dim AdapterC2 As OleDbDataAdapter = CommandC2.ExecuteScalar
             If Conn.State = ConnectionState.Open Then Conn.Close()
+        Finally
+            If Conn.State = ConnectionState.Open Then Conn.Close()
         End Try
 
     End Sub
@@ -552,6 +578,8 @@ Partial Public Class Principale
             strQuery = "UPDATE Fatture SET MarchioCE='NO'"
             CommandC = New OleDbCommand(strQuery, Conn)
             CommandC.ExecuteScalar()
+            If Conn.State = ConnectionState.Open Then Conn.Close()
+        Finally
             If Conn.State = ConnectionState.Open Then Conn.Close()
         End Try
 
@@ -615,9 +643,8 @@ Partial Public Class Principale
 
             End If
 
-            ' This is a fixed cut-off date parsed from text. Its meaning depends on the day/month
-            ' order of the current culture.
-            Dim Cmpare As Date = "20/03/2013"
+            ' This is a fixed cut-off date, 20 March 2013.
+            Dim Cmpare As Date = New Date(2013, 3, 20)
 
             ' Installs after the cut-off get an empty PassList. Earlier installs get the preset
             ' value below.
@@ -631,6 +658,8 @@ Partial Public Class Principale
 
             If Conn.State = ConnectionState.Open Then Conn.Close()
 
+        Finally
+            If Conn.State = ConnectionState.Open Then Conn.Close()
         End Try
 
     End Sub
@@ -673,6 +702,8 @@ Partial Public Class Principale
 
             If Conn.State = ConnectionState.Open Then Conn.Close()
 
+        Finally
+            If Conn.State = ConnectionState.Open Then Conn.Close()
         End Try
 
     End Sub
