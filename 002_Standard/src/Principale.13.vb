@@ -35,6 +35,7 @@ Partial Public Class Principale
             MySql = "create table IvaFatture (ID Counter primary key, IDFattura int,IVA1 int,IVA2 int,IVA3 int,IVA4 int)"
             Dim cmd4 As New OleDbCommand(MySql, Ocx)
             Dim consulta4 As OleDbDataAdapter = cmd4.ExecuteScalar
+            Try
             'Se gia esiste la tabella inserisco valori gia esistenti
             MySql = "SELECT count(*) FROM Fatture"
             Dim cmd2 As New OleDbCommand(MySql, Ocx)
@@ -50,16 +51,15 @@ Partial Public Class Principale
                 ' and this SELECT must cover the same rows.
                 For Ind As Integer = 0 To NumRec2 - 1
                     myReaderF.Read()
-                    ' The day/month/year string is turned into a Date with the current culture,
-                    ' and so are the string literals it is compared with. For example, Giorno 5,
-                    ' Mese 3, Anno 2012 gives "5/3/2012", which falls between the two limits and
-                    ' gets 21.
-                    Dim dta As Date = myReaderF.Item(1) & "/" & myReaderF.Item(2) & "/" & myReaderF.Item(3)
+                    ' The Date is built from its day, month and year parts, so it does not depend
+                    ' on the current culture. For example, Giorno 5, Mese 3, Anno 2012 gives
+                    ' 5 March 2012, which falls between the two limits and gets 21.
+                    Dim dta As Date = New Date(CInt(myReaderF.Item(3)), CInt(myReaderF.Item(2)), CInt(myReaderF.Item(1)))
                     ' Invoices are backfilled with the rate that applied on their date: 20 before
                     ' the first limit, 21 before the second, and 22 after it.
-                    If dta < "17/09/2011" Then
+                    If dta < New Date(2011, 9, 17) Then
                         MySql = "INSERT INTO IvaFatture (IDFattura,IVA1,IVA2,IVA3,IVA4) VALUES (?,0,4,10,20)"
-                    ElseIf dta < "01/10/2013" Then
+                    ElseIf dta < New Date(2013, 10, 1) Then
                         MySql = "INSERT INTO IvaFatture (IDFattura,IVA1,IVA2,IVA3,IVA4) VALUES (?,0,4,10,21)"
                     Else
                         MySql = "INSERT INTO IvaFatture (IDFattura,IVA1,IVA2,IVA3,IVA4) VALUES (?,0,4,10,22)"
@@ -70,7 +70,18 @@ Partial Public Class Principale
                 Next
                 myReaderF.Close()
             End If
-            If Ocx.State = ConnectionState.Open Then Ocx.Close()
+            Catch ex2 As Exception
+                ' A partly filled table is removed with its options, so the next run builds them again.
+                Ocx.Close()
+                Ocx.Open()
+                Dim cmd9 As New OleDbCommand("drop table IvaFatture", Ocx)
+                cmd9.ExecuteNonQuery()
+                cmd9 = New OleDbCommand("drop table OpzioniIva", Ocx)
+                cmd9.ExecuteNonQuery()
+                Throw
+            Finally
+                If Ocx.State = ConnectionState.Open Then Ocx.Close()
+            End Try
         End Try
     End Sub
 
