@@ -293,7 +293,7 @@ Partial Public Class Principale
 
         Dim Pad As String
         If MsgBox("Si desidera esportare anche le immagini associate ai clienti?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
-            FolderBrowserDialog1.ShowDialog()
+            If FolderBrowserDialog1.ShowDialog() <> DialogResult.OK OrElse FolderBrowserDialog1.SelectedPath = "" Then Exit Sub
             Dim Folder As String = String.Concat(New String() {System.DateTime.Today.Year.ToString, System.DateTime.Today.Month.ToString, System.DateTime.Today.Day.ToString, System.DateTime.Now.Hour.ToString, System.DateTime.Now.Minute.ToString, System.DateTime.Now.Second.ToString})
             Pad = FolderBrowserDialog1.SelectedPath & "\Pics" & Folder
 
@@ -447,17 +447,23 @@ Partial Public Class Principale
             Return True
         Catch ex As Exception
             Return False
+        Finally
+            connection.Dispose()
         End Try
 
     End Function
 
     Private Sub BackgroundWorker9_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker9.DoWork
         If ConnectionOn() = True Then
-            InternetCheck = 1
-            AToolStripMenuItem.Image = ArcImg.PictureBox14.Image
+            Me.Invoke(Sub()
+                          InternetCheck = 1
+                          AToolStripMenuItem.Image = ArcImg.PictureBox14.Image
+                      End Sub)
         Else
-            InternetCheck = 0
-            AToolStripMenuItem.Image = ArcImg.PictureBox15.Image
+            Me.Invoke(Sub()
+                          InternetCheck = 0
+                          AToolStripMenuItem.Image = ArcImg.PictureBox15.Image
+                      End Sub)
         End If
     End Sub 'BackgroundWorker9
 
