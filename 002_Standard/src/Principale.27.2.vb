@@ -64,34 +64,38 @@ Partial Public Class Principale
     Function Novità(ByVal Codice) As Boolean
         Dim DBConn As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" + TextBox5.Text + ";Persist Security Info=False")
         Dim RitVisual As Boolean = False
-        If DBConn.State = ConnectionState.Closed Then DBConn.Open()
-        Dim SqlCmd As String = "SELECT count(*) FROM Novità WHERE Codice=?"
-        Dim DBComm As New OleDbCommand(SqlCmd, DBConn)
-        ' Concatenating with "" turns Nothing into an empty string, so the parameter is always
-        ' text. OleDb binds parameters by position, so they must be added in the order of the ?
-        ' marks.
-        DBComm.Parameters.AddWithValue("?", "" & Codice)
-        Dim Leggi As OleDbDataReader = DBComm.ExecuteReader()
-        Leggi.Read()
-        Dim contatore = Leggi.Item(0)
-        ' The reader must be closed before the next command runs on the same connection.
-        Leggi.Close()
-        If contatore > 0 Then
-            SqlCmd = "SELECT Visualizzato FROM Novità WHERE Codice=?"
-            Dim DBComm2 As New OleDbCommand(SqlCmd, DBConn)
-            DBComm2.Parameters.AddWithValue("?", "" & Codice)
-            Dim Leggi2 As OleDbDataReader = DBComm2.ExecuteReader()
-            Leggi2.Read()
-            ' Any nonzero value counts as seen.
-            If Leggi2.Item(0) = 0 Then RitVisual = False Else RitVisual = True
-        Else
-            SqlCmd = "INSERT INTO Novità (Codice,Visualizzato) VALUES (?,0)"
-            Dim DBComm2 As New OleDbCommand(SqlCmd, DBConn)
-            DBComm2.Parameters.AddWithValue("?", "" & Codice)
-            Dim DBDA2 As OleDbDataAdapter = DBComm2.ExecuteScalar
-            RitVisual = False
-        End If
-        If DBConn.State = ConnectionState.Open Then DBConn.Close()
+        Try
+            If DBConn.State = ConnectionState.Closed Then DBConn.Open()
+            Dim SqlCmd As String = "SELECT count(*) FROM Novità WHERE Codice=?"
+            Dim DBComm As New OleDbCommand(SqlCmd, DBConn)
+            ' Concatenating with "" turns Nothing into an empty string, so the parameter is always
+            ' text. OleDb binds parameters by position, so they must be added in the order of the ?
+            ' marks.
+            DBComm.Parameters.AddWithValue("?", "" & Codice)
+            Dim Leggi As OleDbDataReader = DBComm.ExecuteReader()
+            Leggi.Read()
+            Dim contatore = Leggi.Item(0)
+            ' The reader must be closed before the next command runs on the same connection.
+            Leggi.Close()
+            If contatore > 0 Then
+                SqlCmd = "SELECT Visualizzato FROM Novità WHERE Codice=?"
+                Dim DBComm2 As New OleDbCommand(SqlCmd, DBConn)
+                DBComm2.Parameters.AddWithValue("?", "" & Codice)
+                Dim Leggi2 As OleDbDataReader = DBComm2.ExecuteReader()
+                Leggi2.Read()
+                ' Any nonzero value counts as seen.
+                If Leggi2.Item(0) = 0 Then RitVisual = False Else RitVisual = True
+                Leggi2.Close()
+            Else
+                SqlCmd = "INSERT INTO Novità (Codice,Visualizzato) VALUES (?,0)"
+                Dim DBComm2 As New OleDbCommand(SqlCmd, DBConn)
+                DBComm2.Parameters.AddWithValue("?", "" & Codice)
+                Dim DBDA2 As OleDbDataAdapter = DBComm2.ExecuteScalar
+                RitVisual = False
+            End If
+        Finally
+            If DBConn.State = ConnectionState.Open Then DBConn.Close()
+        End Try
         Return RitVisual
     End Function
     ''' <summary>
