@@ -42,7 +42,7 @@ Public Class Utenti
     End Sub
 
     ' Account Utente > Disconnetti Utente closes the menus; Connetti Utente lets Luca in with his
-    ' password, with an employee's menus. Both are logged (the log-out on the Access file always).
+    ' password, with an employee's menus. Both are logged on the database in use.
     <Test>
     Public Sub DisconnettiEConnettiUtente()
         DisconnettiEConnettiUtente(False)
@@ -78,7 +78,7 @@ Public Class Utenti
         Finally
             Esci(principale)
         End Try
-        Assert.AreEqual("L'Utente con username: Mario si è disconnesso|Mario", Sqlite("Database.mdb", "SELECT Testo,Utente FROM Operazioni WHERE Testo LIKE '%disconnesso'"))
+        Assert.AreEqual("L'Utente con username: Mario si è disconnesso|Mario", Leggi(remota, "SELECT Testo,Utente FROM Operazioni WHERE Testo LIKE '%disconnesso'"))
         Assert.AreEqual("L'Utente con username: Luca ha effettuato l'accesso|Luca", Leggi(remota, "SELECT Testo,Utente FROM Operazioni WHERE Testo LIKE '%accesso'"))
     End Sub
 
