@@ -56,6 +56,7 @@ Partial Public Class PartitaDoppia
         Dim rwDatiE As OleDbDataReader
         Dim nContoPD As Integer
         Dim strNomeCompleto As String
+        Dim strFiltroConto As String
 
         If nTot > 0 Then
             strSQL = "SELECT ID,Pagamento,Giorno,Mese,Anno,Numero,Numerazione,Pagata FROM Fatture"
@@ -85,7 +86,8 @@ Partial Public Class PartitaDoppia
                 End If
                 ' An account matches on VAT number or on tax code, or, with neither, on the description.
                 ' Quotes are doubled so an apostrophe in the value does not end the SQL literal.
-                strSQL = "SELECT count(*) FROM ContiPD WHERE (Piva='" & rwDatiA(0).ToString.Replace("'", "''") & "' AND Piva<>'') OR (CODFISC='" & rwDatiA(1).ToString.Replace("'", "''") & "' AND CODFISC<>'') OR (Piva='" & rwDatiA(0).ToString.Replace("'", "''") & "' AND CODFISC='" & rwDatiA(1).ToString.Replace("'", "''") & "' AND Descrizione='" & strNomeCompleto & "')"
+                strFiltroConto = "(Piva='" & rwDatiA(0).ToString.Replace("'", "''") & "' AND Piva<>'') OR (CODFISC='" & rwDatiA(1).ToString.Replace("'", "''") & "' AND CODFISC<>'') OR (Piva='" & rwDatiA(0).ToString.Replace("'", "''") & "' AND CODFISC='" & rwDatiA(1).ToString.Replace("'", "''") & "' AND Descrizione='" & strNomeCompleto & "')"
+                strSQL = "SELECT count(*) FROM ContiPD WHERE " & strFiltroConto
 
                 cmdDatiB = New OleDbCommand(strSQL, objConnection)
                 rwDatiB = cmdDatiB.ExecuteReader()
@@ -95,7 +97,7 @@ Partial Public Class PartitaDoppia
                 nContoPD = 0
                 ' When several accounts match, the first ID returned is used.
                 If nTotArt > 0 Then
-                    strSQL = "SELECT ID FROM ContiPD WHERE (Piva='" & rwDatiA(0).ToString.Replace("'", "''") & "' AND Piva<>'') OR (CODFISC='" & rwDatiA(1).ToString.Replace("'", "''") & "' AND CODFISC<>'') OR (Piva='" & rwDatiA(0).ToString.Replace("'", "''") & "' AND CODFISC='" & rwDatiA(1).ToString.Replace("'", "''") & "' AND Descrizione='" & strNomeCompleto & "')"
+                    strSQL = "SELECT ID FROM ContiPD WHERE " & strFiltroConto
                     cmdDatiD = New OleDbCommand(strSQL, objConnection)
                     rwDatiE = cmdDatiD.ExecuteReader()
                     rwDatiE.Read()
@@ -108,7 +110,7 @@ Partial Public Class PartitaDoppia
                     cmdDatiD = New OleDbCommand(strSQL, objConnection)
                     rwDatiE = cmdDatiD.ExecuteScalar()
 
-                    strSQL = "SELECT ID FROM ContiPD WHERE (Piva='" & rwDatiA(0).ToString.Replace("'", "''") & "' AND Piva<>'') OR (CODFISC='" & rwDatiA(1).ToString.Replace("'", "''") & "' AND CODFISC<>'') OR (Piva='" & rwDatiA(0).ToString.Replace("'", "''") & "' AND CODFISC='" & rwDatiA(1).ToString.Replace("'", "''") & "' AND Descrizione='" & strNomeCompleto & "')"
+                    strSQL = "SELECT ID FROM ContiPD WHERE " & strFiltroConto
                     cmdDatiC = New OleDbCommand(strSQL, objConnection)
                     rwDatiC = cmdDatiC.ExecuteReader()
                     rwDatiC.Read()
@@ -184,7 +186,8 @@ Partial Public Class PartitaDoppia
                 Else
                     strNomeCompleto = rwDatiA(3).ToString.Replace("'", "''") & " " & rwDatiA(4).ToString.Replace("'", "''")
                 End If
-                strSQL = "SELECT count(*) FROM ContiPD WHERE (Piva='" & rwDatiA(0).ToString.Replace("'", "''") & "' AND Piva<>'') OR (CODFISC='" & rwDatiA(1).ToString.Replace("'", "''") & "' AND CODFISC<>'') OR (Piva='" & rwDatiA(0).ToString.Replace("'", "''") & "' AND CODFISC='" & rwDatiA(1).ToString.Replace("'", "''") & "' AND Descrizione='" & strNomeCompleto & "')"
+                strFiltroConto = "(Piva='" & rwDatiA(0).ToString.Replace("'", "''") & "' AND Piva<>'') OR (CODFISC='" & rwDatiA(1).ToString.Replace("'", "''") & "' AND CODFISC<>'') OR (Piva='" & rwDatiA(0).ToString.Replace("'", "''") & "' AND CODFISC='" & rwDatiA(1).ToString.Replace("'", "''") & "' AND Descrizione='" & strNomeCompleto & "')"
+                strSQL = "SELECT count(*) FROM ContiPD WHERE " & strFiltroConto
                 cmdDatiB = New OleDbCommand(strSQL, objConnection)
                 rwDatiB = cmdDatiB.ExecuteReader()
                 rwDatiB.Read()
@@ -192,7 +195,7 @@ Partial Public Class PartitaDoppia
                 rwDatiB.Close()
                 nContoPD = 0
                 If nTotArt > 0 Then
-                    strSQL = "SELECT ID FROM ContiPD WHERE (Piva='" & rwDatiA(0).ToString.Replace("'", "''") & "' AND Piva<>'') OR (CODFISC='" & rwDatiA(1).ToString.Replace("'", "''") & "' AND CODFISC<>'') OR (Piva='" & rwDatiA(0).ToString.Replace("'", "''") & "' AND CODFISC='" & rwDatiA(1).ToString.Replace("'", "''") & "' AND Descrizione='" & strNomeCompleto & "')"
+                    strSQL = "SELECT ID FROM ContiPD WHERE " & strFiltroConto
                     cmdDatiD = New OleDbCommand(strSQL, objConnection)
                     rwDatiE = cmdDatiD.ExecuteReader()
                     rwDatiE.Read()
@@ -203,7 +206,7 @@ Partial Public Class PartitaDoppia
                     cmdDatiD = New OleDbCommand(strSQL, objConnection)
                     rwDatiE = cmdDatiD.ExecuteScalar()
 
-                    strSQL = "SELECT ID FROM ContiPD WHERE (Piva='" & rwDatiA(0).ToString.Replace("'", "''") & "' AND Piva<>'') OR (CODFISC='" & rwDatiA(1).ToString.Replace("'", "''") & "' AND CODFISC<>'') OR (Piva='" & rwDatiA(0).ToString.Replace("'", "''") & "' AND CODFISC='" & rwDatiA(1).ToString.Replace("'", "''") & "' AND Descrizione='" & strNomeCompleto & "')"
+                    strSQL = "SELECT ID FROM ContiPD WHERE " & strFiltroConto
                     cmdDatiC = New OleDbCommand(strSQL, objConnection)
                     rwDatiC = cmdDatiC.ExecuteReader()
                     rwDatiC.Read()
@@ -276,7 +279,8 @@ Partial Public Class PartitaDoppia
                 Else
                     strNomeCompleto = rwDatiA(3).ToString.Replace("'", "''") & " " & rwDatiA(4).ToString.Replace("'", "''")
                 End If
-                strSQL = "SELECT count(*) FROM ContiPD WHERE (Piva='" & rwDatiA(0).ToString.Replace("'", "''") & "' AND Piva<>'') OR (CODFISC='" & rwDatiA(1).ToString.Replace("'", "''") & "' AND CODFISC<>'') OR (Piva='" & rwDatiA(0).ToString.Replace("'", "''") & "' AND CODFISC='" & rwDatiA(1).ToString.Replace("'", "''") & "' AND Descrizione='" & strNomeCompleto & "')"
+                strFiltroConto = "(Piva='" & rwDatiA(0).ToString.Replace("'", "''") & "' AND Piva<>'') OR (CODFISC='" & rwDatiA(1).ToString.Replace("'", "''") & "' AND CODFISC<>'') OR (Piva='" & rwDatiA(0).ToString.Replace("'", "''") & "' AND CODFISC='" & rwDatiA(1).ToString.Replace("'", "''") & "' AND Descrizione='" & strNomeCompleto & "')"
+                strSQL = "SELECT count(*) FROM ContiPD WHERE " & strFiltroConto
 
                 cmdDatiB = New OleDbCommand(strSQL, objConnection)
                 rwDatiB = cmdDatiB.ExecuteReader()
@@ -285,7 +289,7 @@ Partial Public Class PartitaDoppia
                 rwDatiB.Close()
                 nContoPD = 0
                 If nTotArt > 0 Then
-                    strSQL = "SELECT ID FROM ContiPD WHERE (Piva='" & rwDatiA(0).ToString.Replace("'", "''") & "' AND Piva<>'') OR (CODFISC='" & rwDatiA(1).ToString.Replace("'", "''") & "' AND CODFISC<>'') OR (Piva='" & rwDatiA(0).ToString.Replace("'", "''") & "' AND CODFISC='" & rwDatiA(1).ToString.Replace("'", "''") & "' AND Descrizione='" & strNomeCompleto & "')"
+                    strSQL = "SELECT ID FROM ContiPD WHERE " & strFiltroConto
                     cmdDatiD = New OleDbCommand(strSQL, objConnection)
                     rwDatiE = cmdDatiD.ExecuteReader()
                     rwDatiE.Read()
@@ -298,7 +302,7 @@ Partial Public Class PartitaDoppia
                     cmdDatiD = New OleDbCommand(strSQL, objConnection)
                     rwDatiE = cmdDatiD.ExecuteScalar()
 
-                    strSQL = "SELECT ID FROM ContiPD WHERE (Piva='" & rwDatiA(0).ToString.Replace("'", "''") & "' AND Piva<>'') OR (CODFISC='" & rwDatiA(1).ToString.Replace("'", "''") & "' AND CODFISC<>'') OR (Piva='" & rwDatiA(0).ToString.Replace("'", "''") & "' AND CODFISC='" & rwDatiA(1).ToString.Replace("'", "''") & "' AND Descrizione='" & strNomeCompleto & "')"
+                    strSQL = "SELECT ID FROM ContiPD WHERE " & strFiltroConto
                     cmdDatiC = New OleDbCommand(strSQL, objConnection)
                     rwDatiC = cmdDatiC.ExecuteReader()
                     rwDatiC.Read()
