@@ -355,8 +355,9 @@ Partial Public Class Principale
         Dim giornoDopoMinute = "Min1<" & DateTime.Now.AddMinutes(1).Minute
 
         Dim giornoDopoOraMinute = "(Min1+(Ora1*60))<" & (Int(DateTime.Now.Minute) + 1 + (Int(DateTime.Now.Hour)) * 60)
+        Dim giornoOggiData = "Data1<#" & Date.Today.Month & "/" & Date.Today.Day & "/" & Date.Today.Year & "#"
 
-        rowAl = "SELECT count(*) FROM Allarme WHERE (OK=1 AND ((Data1<#" & Date.Today.Month & "/" & Date.Today.Day & "/" & Date.Today.Year & "#) OR (" & giornoDopoData & " AND " & giornoDopoOraMinute & ")))"
+        rowAl = "SELECT count(*) FROM Allarme WHERE (OK=1 AND ((" & giornoOggiData & ") OR (" & giornoDopoData & " AND " & giornoDopoOraMinute & ")))"
         comando = New OleDb.OleDbCommand(rowAl, connessioneDB)
         lettoreDB = comando.ExecuteReader()
         lettoreDB.Read()
@@ -383,7 +384,7 @@ Partial Public Class Principale
                        & Date.Today.Year & "#"
 
 
-        rowAl = "SELECT count(*) FROM Allarme WHERE ((OK=1 AND ((Data1<#" & Date.Today.Month & "/" & Date.Today.Day & "/" & Date.Today.Year & "#) OR (" & giornoDopoData & " AND " & giornoDopoOraMinute & "))) OR " & giornoPrimaDataAnno & " )"
+        rowAl = "SELECT count(*) FROM Allarme WHERE ((OK=1 AND ((" & giornoOggiData & ") OR (" & giornoDopoData & " AND " & giornoDopoOraMinute & "))) OR " & giornoPrimaDataAnno & " )"
         comando = New OleDb.OleDbCommand(rowAl, connessioneDB)
         lettoreDB = comando.ExecuteReader()
         lettoreDB.Read()
