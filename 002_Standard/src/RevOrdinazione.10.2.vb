@@ -233,9 +233,9 @@ Partial Public Class RevOrdinazione
             End Select
             ' If DataGridView1 has no current row, this throws, and the error is handled in Catch
             ' below.
-            DataGridView2.Rows(RecNr2).Cells(0).Value = (DataGridView2.Rows(RecNr2).Cells(0).Value + (DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value)) * 1
+            DataGridView2.Rows(RecNr2).Cells(0).Value = DataGridView2.Rows(RecNr2).Cells(0).Value + (DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value * 1)
             DataGridView2.Rows(RecNr2).Cells(2).Value = DataGridView2.Rows(RecNr2).Cells(2).Value + (DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value * 1)
-            DataGridView2.Rows(RecNr2).Cells(3).Value = (DataGridView2.Rows(RecNr2).Cells(3).Value + (DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(8).Value)) * 1
+            DataGridView2.Rows(RecNr2).Cells(3).Value = DataGridView2.Rows(RecNr2).Cells(3).Value + (DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(8).Value * 1)
             DataGridView3.Rows(0).Cells(0).Value = DataGridView3.Rows(0).Cells(0).Value + (DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value * 1)
             DataGridView3.Rows(0).Cells(1).Value = (DataGridView3.Rows(0).Cells(1).Value + (DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(8).Value * 1))
             If Err.Number <> 0 Then
