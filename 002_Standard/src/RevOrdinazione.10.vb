@@ -209,7 +209,7 @@ errore:
         TTOC = (TextBox12.Text * 1) * TextBox10.Text
         ' Button5 is enabled only when all six fields are filled and the document total does not
         ' exceed TTOC.
-        If Not TextBox10.Text = "" And Not TextBox11.Text = "" And Not TextBox12.Text = "" And Not TextBox14.Text = "" And Not ComboBox2.Text = "" And Not ComboBox3.Text = "" And TOTDOC <= TTOC Then
+        If Not TextBox10.Text = "" And Not TextBox11.Text = "" And Not TextBox12.Text = "" And Not TextBox14.Text = "" And Not ComboBox2.Text = "" And Not ComboBox3.Text = "" And IsNumeric(TextBox14.Text) And TOTDOC <= TTOC Then
             Button5.Enabled = True
         Else
             Button5.Enabled = False
