@@ -56,6 +56,7 @@ Partial Public Class RevOrdinazione
 error_handler:
             If Err.Number = 0 Then
             Else
+                If objConnection.State = ConnectionState.Open Then objConnection.Close()
                 MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
                 ' Day, month, hour and minute are not zero-padded, so 9:07 is logged as "Ora:9:7".
                 File.AppendAllText(Application.StartupPath & "\Error.log", Date.Now.Day.ToString() & "/" & Date.Now.Month.ToString() & "/" & Date.Now.Year.ToString() & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Erl() & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description() & vbCrLf)
@@ -87,7 +88,7 @@ error_handler:
     End Function
     ''' <summary>
     ''' Fills ComboBox6 with every ARTIVA value. There is no local error handler, so a failure here
-    ''' goes to the caller's handler and the connection is left in whatever state it had.
+    ''' goes to the caller's handler, which closes the connection.
     ''' </summary>
     Private Sub riempiartiva()
         If objConnection.State = ConnectionState.Closed Then
@@ -121,10 +122,8 @@ error_handler:
                 nomeIVA = myReader(0).ToString
                 Me.ComboBox6.Items.Add(nomeIVA)
             Next
-            ' When ARTIVA is empty this reader is not closed here; closing the connection below
-            ' ends it.
-            myReader.Close()
         End If
+        myReader.Close()
         If objConnection.State = ConnectionState.Open Then
             objConnection.Close()
         End If
@@ -187,6 +186,7 @@ error_handler:
 errorhandler:
             If Err.Number = 0 Then
             Else
+                If objConnection.State = ConnectionState.Open Then objConnection.Close()
                 MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
                 File.AppendAllText(Application.StartupPath & "\Error.log", Date.Now.Day.ToString() & "/" & Date.Now.Month.ToString() & "/" & Date.Now.Year.ToString() & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Erl() & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description() & vbCrLf)
             End If
@@ -240,6 +240,7 @@ errorhandler:
 errorhandler:
             If Err.Number = 0 Then
             Else
+                If objConnection.State = ConnectionState.Open Then objConnection.Close()
                 MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
                 File.AppendAllText(Application.StartupPath & "\Error.log", Date.Now.Day.ToString() & "/" & Date.Now.Month.ToString() & "/" & Date.Now.Year.ToString() & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Erl() & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description() & vbCrLf)
             End If
@@ -326,6 +327,11 @@ errorhandler:
 errorhandler:
             If Err.Number = 0 Then
             Else
+                If myReader IsNot Nothing AndAlso Not myReader.IsClosed Then myReader.Close()
+                If myReader3 IsNot Nothing AndAlso Not myReader3.IsClosed Then myReader3.Close()
+                If objConnection.State = ConnectionState.Open Then
+                    objConnection.Close()
+                End If
                 MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
                 File.AppendAllText(Application.StartupPath & "\Error.log", Date.Now.Day.ToString() & "/" & Date.Now.Month.ToString() & "/" & Date.Now.Year.ToString() & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Erl() & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description() & vbCrLf)
             End If
