@@ -74,6 +74,8 @@ Partial Public Class RevOrdinazione
 ' The normal path also reaches this label, and with Err.Number at 0 nothing is reported.
 errHand:
         If Err.Number <> 0 Then
+            If dr IsNot Nothing AndAlso Not dr.IsClosed Then dr.Close()
+            If (objConnection.State = ConnectionState.Open) Then objConnection.Close()
             MsgBox("Unexpected error " + Err.Number.ToString + " in Form " + Me.Name.ToString + vbNewLine + "Contattare il Fornitore del Software per segnalare l'errore.")
             System.IO.File.AppendAllText(Application.StartupPath + "\Error.log", DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & Chr(9) & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbNewLine)
             Exit Sub
@@ -164,6 +166,10 @@ errHand:
         If (objConnection.State = ConnectionState.Open) Then objConnection.Close()
 errHand:
         If Err.Number <> 0 Then
+            If dr IsNot Nothing AndAlso Not dr.IsClosed Then dr.Close()
+            If dr1 IsNot Nothing AndAlso Not dr1.IsClosed Then dr1.Close()
+            If dr2 IsNot Nothing AndAlso Not dr2.IsClosed Then dr2.Close()
+            If (objConnection.State = ConnectionState.Open) Then objConnection.Close()
             MsgBox("Unexpected error " + Err.Number.ToString + " in Form " + Me.Name.ToString + vbNewLine + "Contattare il Fornitore del Software per segnalare l'errore.")
             File.AppendAllText(Application.StartupPath + "\Error.log", DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & Chr(9) & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbNewLine)
             Exit Sub
@@ -183,6 +189,7 @@ errHand:
             NumPagine = Int(1 + (DataGridView1.Rows.Count / 20 - 0.01))
         End If
 
+        If PrintPreviewDialog1 IsNot Nothing Then PrintPreviewDialog1.Dispose()
         PrintPreviewDialog1 = New PrintPreviewDialog
         PrintPreviewDialog1.Document = PrintDocument1
         ' PrintDocument1 is reused, so a printer name set here stays in place for later previews
