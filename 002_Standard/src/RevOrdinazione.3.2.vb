@@ -287,7 +287,7 @@ errHandler:
 
             ' The price is parsed again; an unparsable text gives 0 here too.
             Double.TryParse(TextBox12.Text, PREZZOMIO)
-            Dim COSTO_UNITARIO_PIVA As Double = Math.Round(PREZZOMIO, 3, MidpointRounding.AwayFromZero).ToString & virg
+            Dim COSTO_UNITARIO_PIVA As Double = Math.Round(PREZZOMIO, 3, MidpointRounding.AwayFromZero)
 
             ' Gross without a discount is round(p + p * rate/100 - s, 2) * q. Example: p=50,
             ' rate=22, s=0, q=3 gives 61 * 3 = 183.
