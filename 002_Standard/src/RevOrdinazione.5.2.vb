@@ -10,6 +10,7 @@ Partial Public Class RevOrdinazione
 #End Region
 
     Private Sub emettifattura()
+        On Error GoTo GestioneErrore
         Dim SGA As Double
         Dim CSIMP As String
         Dim CSGA As String
@@ -123,7 +124,7 @@ Partial Public Class RevOrdinazione
 
         Dim cmdText2 As String = "UPDATE IntestazioneOrdinazione SET Nome='" & nome & "',Via='" & indirizzo & "',N='" & n & "',CAP='" & cap2 & "',Citta='" & città2 & "',Stato='" & stato2 & "',Piva='" & piva22 & "',CF='" & prov & "',Reg='" & reg & "',Logo='" & logo & "' WHERE Fattura=" & ID & ""
         Dim MyCmD13 As New OleDbCommand(cmdText2, objConnection)
-        myDataAdapterA = MyCmD13.ExecuteScalar()
+        If rowsy5 = 1 Then myDataAdapterA = MyCmD13.ExecuteScalar()
 
         Dim SqlE1 As String = "SELECT count(*) FROM Fornitori WHERE ID=" & CLIENTE(ComboBox1.SelectedIndex) & ""
         Dim myCmdD1 As New OleDbCommand(SqlE1, objConnection)
@@ -308,7 +309,10 @@ Partial Public Class RevOrdinazione
         If objConnection.State = ConnectionState.Open Then objConnection.Close()
 
 
+GestioneErrore:
         If Err.Number <> Nothing Then
+            If myDrD1 IsNot Nothing AndAlso Not myDrD1.IsClosed Then myDrD1.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.", MsgBoxStyle.OkOnly)
             Dim FILE_NAME As String = Application.StartupPath & "\Error.log"
 
