@@ -180,8 +180,8 @@ Partial Public Class RevOrdinazione
         End If
     End Sub
     Private Sub TextBox15_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBox15.MouseClick
-        If TextBox12.Text = "0,00" Then
-            TextBox12.Text = ""
+        If TextBox15.Text = "0,00" Then
+            TextBox15.Text = ""
         End If
     End Sub
 
@@ -191,8 +191,8 @@ Partial Public Class RevOrdinazione
         End If
     End Sub
     Private Sub TextBox16_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBox16.MouseClick
-        If TextBox12.Text = "0,00" Then
-            TextBox12.Text = ""
+        If TextBox16.Text = "0,00" Then
+            TextBox16.Text = ""
         End If
     End Sub
 
@@ -202,8 +202,8 @@ Partial Public Class RevOrdinazione
         End If
     End Sub
     Private Sub TextBox17_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBox17.MouseClick
-        If TextBox12.Text = "0,00" Then
-            TextBox12.Text = ""
+        If TextBox17.Text = "0,00" Then
+            TextBox17.Text = ""
         End If
     End Sub
 
@@ -434,7 +434,7 @@ exception:
 
             ' If the order has no IvaOrdinazioni row, Read returns False and the Item call throws.
             ' That sends control to the Catch, which uses the form-wide rates.
-            lettore.Read()
+            If Not lettore.Read() Then lettore.Close()
             DataGridView2.Rows(0).Cells(1).Value = lettore.Item(0) & "%"
             DataGridView2.Rows(1).Cells(1).Value = lettore.Item(1) & "%"
             DataGridView2.Rows(2).Cells(1).Value = lettore.Item(2) & "%"
