@@ -109,6 +109,8 @@ Partial Public Class RevOrdinazione
         Dim PCh As String
         Dim compassoLog As String
 
+        On Error GoTo GestioneErrore
+
         cmd = New Data.OleDb.OleDbCommand
         If objConnection.State = ConnectionState.Closed Then
             objConnection.Open()
@@ -188,9 +190,11 @@ Partial Public Class RevOrdinazione
             NATT.Close()
         End If
         'Salvataggio dei dati dell'intestazione dell'ordinazione
-        Query = "UPDATE IntestazioneOrdinazione SET Nome='" & nome & "',Via='" & Via & "',N='" & N & "',CAP='" & CAP & "',Citta='" & Citta & "',Stato='" & Stato & "',Piva='" & Piva & "',CF='" & CF & "',Reg='" & Reg & "',Logo='" & FILE & "' WHERE Fattura=" & IDx & ""
-        Intestazione = New Data.OleDb.OleDbCommand(Query, objConnection)
-        DT = Intestazione.ExecuteScalar
+        If conteggio = 1 Then
+            Query = "UPDATE IntestazioneOrdinazione SET Nome='" & nome & "',Via='" & Via & "',N='" & N & "',CAP='" & CAP & "',Citta='" & Citta & "',Stato='" & Stato & "',Piva='" & Piva & "',CF='" & CF & "',Reg='" & Reg & "',Logo='" & FILE & "' WHERE Fattura=" & IDx & ""
+            Intestazione = New Data.OleDb.OleDbCommand(Query, objConnection)
+            DT = Intestazione.ExecuteScalar
+        End If
 
         Query = "SELECT count(*) FROM Fornitori WHERE ID=" & If(ComboBox8.SelectedIndex = -1, 0, CLIENTE(ComboBox8.SelectedIndex)) & ""
         SicurezzaEse = New Data.OleDb.OleDbCommand(Query, objConnection)
@@ -361,7 +365,9 @@ Partial Public Class RevOrdinazione
             objConnection.Close()
         End If
 
+GestioneErrore:
         If Err.Number <> 0 Then
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.", MsgBoxStyle.OkOnly)
             Dim logFile As String = Application.StartupPath & "\Error.log"
             Dim logMsg As String = DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" _
