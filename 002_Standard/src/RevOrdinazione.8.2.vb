@@ -126,7 +126,7 @@ Partial Public Class RevOrdinazione
         ' Execution also reaches errore on success. Err.Number is then 0, so nothing is shown or
         ' logged.
         On Error GoTo errore
-        Dim myReader As OleDbDataReader
+        Dim myReader As OleDbDataReader = Nothing
         Dim comando As OleDbCommand
         Dim sql1 As String
         Dim a As Integer
@@ -182,6 +182,8 @@ errore:
             'Scrive l'errore nel file Error.Log
             System.IO.File.AppendAllText(Application.StartupPath & "\Error.log", Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
         End If
+        If myReader IsNot Nothing AndAlso Not myReader.IsClosed Then myReader.Close()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
     End Sub
     Private Sub ComboBox8_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox8.SelectedIndexChanged
         riempidaticlienti()
@@ -241,6 +243,7 @@ errore:
     Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
         ' Takes VAT out of a gross price. With 122 and rate 22, 122 / 1.22 gives 100. The rate
         ' text must be an integer for CInt.
+        If Not IsNumeric(TextBox12.Text) Or Not IsNumeric(ComboBox3.Text) Then Exit Sub
         Dim prezzo As Double = CDbl(TextBox12.Text)
         Dim iva As String = ComboBox3.Text
         Dim nuovoprezzo As Double
@@ -253,6 +256,7 @@ errore:
     Private Sub TextBox1_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox1.TextChanged
         ' Month numbers 4, 6, 9 and 11 cap the day at 30, month 2 caps it at 29, and every other
         ' month caps it at 31. The comparisons convert the text to numbers implicitly.
+        If IsNumeric(TextBox1.Text) AndAlso IsNumeric(ComboBox9.Text) Then
         If (ComboBox9.Text = 11 Or ComboBox9.Text = 9 Or ComboBox9.Text = 4 Or ComboBox9.Text = 6) And TextBox1.Text <> "" Then
             If TextBox1.Text > 30 Then
                 ' Setting Text here raises TextChanged again. On that pass the value is within the
@@ -269,6 +273,7 @@ errore:
                     TextBox1.Text = "31"
                 End If
             End If
+        End If
         End If
         ' The row routines run only for numeric day text, so typing a non-number skips them.
         If TextBox1.Text <> "" And IsNumeric(TextBox1.Text) = True Then
