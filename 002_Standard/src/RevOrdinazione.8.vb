@@ -6,7 +6,8 @@ Partial Public Class RevOrdinazione
 #Region "Caricamento Ordine"
     Private Sub riempifattura()
         ' Any failure jumps to the handler, which shows a message and appends to Error.log beside
-        ' the executable. The remaining steps, including the final Close, are skipped.
+        ' the executable. The remaining steps are skipped; the handler closes the order reader and
+        ' the connection.
         On Error GoTo ERR_caricamento_Fatt
         cancellafattura()
         Dim objComm As New OleDbCommand
@@ -174,6 +175,8 @@ Partial Public Class RevOrdinazione
         Exit Sub
 
 ERR_caricamento_Fatt:
+        If dr9 IsNot Nothing AndAlso Not dr9.IsClosed Then dr9.Close()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
         MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbNewLine & "Contattare il Fornitore del Software per segnalare l'errore.")
         System.IO.File.AppendAllText(Application.StartupPath & "\Error.log",
      Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbNewLine)
@@ -267,11 +270,11 @@ ERR_caricamento_Fatt:
                     Dim totle2 As Double
                     primoscon = Math.Round(prim * sc1 - secon, 2, MidpointRounding.AwayFromZero)
                     totle2 = (Math.Round(primoscon * sc2 / 100, 2, MidpointRounding.AwayFromZero))
-                    ' Spreads the amount discount over the units, applies the percentage to what
-                    ' is left and adds it to the unit price. It then multiplies by quantity and
-                    ' subtracts the amount once. Example: price 10, quantity 2, amount 4 and
-                    ' percentage 10 give (10 + (10 - 2) * 10 / 100) * 2 - 4 = 17,60.
-                    Dim scIFS As Double = Math.Round(((prim + ((prim - (secon / sc1)) * sc2 / 100)) * sc1) - secon, 2, MidpointRounding.AwayFromZero)
+                    ' Applies the percentage to the line amount less the amount discount, adds it
+                    ' to the line amount and subtracts the amount once. Example: price 10, quantity
+                    ' 2, amount 4 and percentage 10 give 20 + (20 - 4) * 10 / 100 - 4 = 17,60. It
+                    ' does not divide by the quantity, so a quantity of 0 gives a finite value.
+                    Dim scIFS As Double = Math.Round((prim * sc1) + (((prim * sc1) - secon) * sc2) / 100 - secon, 2, MidpointRounding.AwayFromZero)
                     DataGridView1.Rows(i).Cells(8).Value = scIFS
                 Else
                     Dim pre As Integer = prezzo * 100
@@ -320,6 +323,7 @@ ERR_caricamento_Fatt:
 
         Exit Sub
 ERRrigheFattura:
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
         MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbNewLine & "Contattare il Fornitore del Software per segnalare l'errore.")
         System.IO.File.AppendAllText(Application.StartupPath & "\Error.log",
      Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbNewLine)
