@@ -65,10 +65,10 @@ Partial Public Class RevOrdinazione
                             Dim MarkupTotale As Double = Math.Round(PrezzoScontoFinaleUnitario * MarkUp3 / 100, 2, MidpointRounding.AwayFromZero)
                             ' Markup applies to the list price minus the per-unit share of the
                             ' discount. For example, with list price 100, quantity 2, discount 10
-                            ' and markup 30: (100 + (100 - 5) * 30 / 100) * 2 - 10 = 247. A zero
-                            ' quantity raises no error here, because the Double division gives a
-                            ' non-finite value.
-                            Dim PrezzoScontoFinale3 As Object = Math.Round(((PrezzoLordo + ((PrezzoLordo - (PrezzoScontoPercentuale3 / QuantitaOrdine)) * MarkUp3) / 100) * QuantitaOrdine) - PrezzoScontoPercentuale3, 2, MidpointRounding.AwayFromZero)
+                            ' and markup 30: (100 + (100 - 5) * 30 / 100) * 2 - 10 = 247. The
+                            ' expression is multiplied out so that it does not divide by the
+                            ' quantity, and a zero quantity gives a finite value.
+                            Dim PrezzoScontoFinale3 As Object = Math.Round((PrezzoLordo * QuantitaOrdine) + (((PrezzoLordo * QuantitaOrdine) - PrezzoScontoPercentuale3) * MarkUp3) / 100 - PrezzoScontoPercentuale3, 2, MidpointRounding.AwayFromZero)
                             DataGridView1.Rows(r).Cells(8).Value = PrezzoScontoFinale3
 
 
