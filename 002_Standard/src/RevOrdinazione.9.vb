@@ -72,6 +72,11 @@ Partial Public Class RevOrdinazione
         End If
         Exit Sub
 Erroregenerico:
+        If myreader6 IsNot Nothing AndAlso Not myreader6.IsClosed Then myreader6.Close()
+        If myreader5 IsNot Nothing AndAlso Not myreader5.IsClosed Then myreader5.Close()
+        If objConnection.State = ConnectionState.Open Then
+            objConnection.Close()
+        End If
         If Err.Number <> 0 Then
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbNewLine & "Contattare il Fornitore del Software per segnalare l'errore.")
 
