@@ -50,6 +50,7 @@ Public Class RiattivaUtente
         datareader = ComandoCorrente.ExecuteReader
         ' Reading exactly the Count(*) rows keeps memo aligned with the list, so memo(i) holds the
         ' ID (column 0) of list item i.
+        ReDim memo(conta)
         For i = 0 To conta - 1
             datareader.Read()
             ListBox1.Items.Add(datareader.GetValue(1) & " " & datareader.GetValue(2) & "    Ruolo : " & datareader.GetValue(4) & " ")
@@ -68,6 +69,9 @@ Errore:
             MsgBox("Unexpected error" + Err.Number.ToString() + " in Form " + Me.Name.ToString() + vbCrLf + "Contattare il Fornitore del Software per segnalare l'errore.")
             ' The date is written day/month/year, with Erl giving the failing numbered line.
             System.IO.File.AppendAllText(Application.StartupPath & "\Error.log", Date.Now.Day.ToString() & "/" & Date.Now.Month.ToString() & "/" & Date.Now.Year.ToString() & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Erl() & " in Form " & Me.Name.ToString() & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
+            If dataReader1 IsNot Nothing AndAlso Not dataReader1.IsClosed Then dataReader1.Close()
+            If datareader IsNot Nothing AndAlso Not datareader.IsClosed Then datareader.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
         End If
         Exit Sub
     End Sub
@@ -119,6 +123,8 @@ Errore:
         If Err.Number <> 0 Then
             MsgBox("Unexpected error" + Err.Number.ToString() + " in Form " + Me.Name.ToString() + vbCrLf + "Contattare il Fornitore del Software per segnalare l'errore.")
             System.IO.File.AppendAllText(Application.StartupPath & "\Error.log", Date.Now.Day.ToString() & "/" & Date.Now.Month.ToString() & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Erl() & " in Form " & Me.Name.ToString() & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
+            If datareader IsNot Nothing AndAlso Not datareader.IsClosed Then datareader.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
         End If
         Exit Sub
     End Sub
