@@ -9,6 +9,7 @@ Partial Public Class ScadenzarioG
     ''' Customer IDs, indexed by ComboBox5.SelectedIndex. The order must match the combo items.
     ''' </summary>
     Dim CLIENTE() As Integer
+    Private modificaRiuscita As Boolean
 
     Friend WithEvents TextBox1 As System.Windows.Forms.TextBox
     Friend WithEvents TextBox2 As System.Windows.Forms.TextBox
@@ -175,6 +176,9 @@ Partial Public Class ScadenzarioG
 
         ' modifica reads the form fields, so it must run before cancellacampi clears them.
         modifica()
+        If Not modificaRiuscita Then
+            Exit Sub
+        End If
         cancellacampi()
         Me.DataGridView2.Rows.Clear()
         scadenzesaltate()
@@ -185,6 +189,7 @@ Partial Public Class ScadenzarioG
     End Sub
 
     Private Sub modifica()
+        modificaRiuscita = False
         On Error GoTo 80
 
         ' The notes are split into four 250-character parts for Nota1-Nota4. For example, 600
@@ -270,7 +275,7 @@ Partial Public Class ScadenzarioG
             strsql += "Nota1=?,Nota2=?,Nota3=?,Nota4=?,Datainserimento=#" & DataDefault & "#,"
             ' When the entry is not done, DataFatto is left as it was.
             strsql += "Fatto='N',"
-            If CheckBox4.Checked = False Then
+            If CheckBox4.Checked = False Or ComboBox5.SelectedIndex < 0 Then
                 strsql += "Cliente=0,"
             Else
                 strsql += "Cliente=" & CLIENTE(ComboBox5.SelectedIndex) & ","
@@ -319,6 +324,7 @@ Partial Public Class ScadenzarioG
             objConnection.Close()
         End If
 
+        modificaRiuscita = True
         MsgBox("La scadenza è stata modificata.")
 80:
         If Err.Number <> 0 Then
