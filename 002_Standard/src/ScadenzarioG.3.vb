@@ -266,7 +266,7 @@ errore:
         ' Entries 6 and 7 filter by done status and ignore TextBox9.
         CampiComboFiltro(6) = "AND FATTO='S'"
         ComboBox4.Items.Add("SOLO DA FARE")
-        CampiComboFiltro(7) = "AND FATTO='N'"
+        CampiComboFiltro(7) = "AND FATTO<>'S'"
         TextBox9.Text = Replace(TextBox9.Text, "''", "'")
         ' If the index changes, this raises SelectedIndexChanged, which refreshes the list when
         ' CheckBox2 is checked.
