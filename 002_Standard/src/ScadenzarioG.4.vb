@@ -42,7 +42,7 @@ Partial Public Class ScadenzarioG
             CampiComboFiltro(6) = "AND FATTO='S'"
         End If
         If ComboBox4.SelectedIndex = 7 Then
-            CampiComboFiltro(7) = "AND FATTO='N'"
+            CampiComboFiltro(7) = "AND FATTO<>'S'"
         End If
 
 
@@ -121,7 +121,7 @@ errorHandler:       'ERROR HANDLER
         Dim i As Integer
         Dim conto As Integer
         Dim objCommand As OleDbCommand
-        Dim objReader As OleDbDataReader
+        Dim objReader As OleDbDataReader = Nothing
         If objConnection.State = ConnectionState.Closed Then
             objConnection.Open()
         End If
@@ -162,6 +162,8 @@ errorHandler:       'ERROR HANDLER
         End If
 errorHandler:       'ERROR HANDLER
         If Err.Number Then
+            If objReader IsNot Nothing AndAlso Not objReader.IsClosed Then objReader.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbNewLine & "Contattare il Fornitore del Software per segnalare l'errore.")
             'SCRIVI ERRORE IN FILE
             Dim logFile As String = Application.StartupPath + "\Error.log"
