@@ -4,6 +4,9 @@ Imports System.Data.OleDb
 Partial Public Class ScadenzarioG
     Inherits System.Windows.Forms.Form
 
+    ' True once salvanuono has written the new entry.
+    Private salvataggioRiuscito As Boolean
+
     Private Sub CaricaScadenzeGiornaliere()
         Dim CmdRicerca As OleDbCommand
         Dim camposcad2 As Integer
@@ -217,6 +220,8 @@ Partial Public Class ScadenzarioG
 L1:     If Err.Number <> 0 Then
             MsgBox("Unexpected error" + Err.Number.ToString + " in Form " + Me.Name.ToString + vbCrLf + "Contattare il Fornitore del Software per segnalare l'errore.")
             System.IO.File.AppendAllText(Application.StartupPath & "\" & "Error.log", Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Erl() & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
+            If readerScad IsNot Nothing AndAlso Not readerScad.IsClosed Then readerScad.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
         Else
 
         End If
@@ -299,9 +304,10 @@ L1:     If Err.Number <> 0 Then
             Exit Sub
         End If
         If ComboBox2.Text <> "" Then
-            ' salvanuono reports its own errors and returns nothing, so the reload and clearing
-            ' steps run either way.
+            ' salvanuono reports its own errors; if the entry was not written, the typed fields
+            ' are kept and nothing is reloaded.
             salvanuono()
+            If Not salvataggioRiuscito Then Exit Sub
             scadenzesaltate()
             CaricaScadenzeGiornaliere()
             cancellacampi()
@@ -315,6 +321,7 @@ L1:     If Err.Number <> 0 Then
         ' Any error jumps to L0, which skips the success message, shows the error and appends it
         ' to Error.log in the program folder.
         On Error GoTo L0
+        salvataggioRiuscito = False
         Dim CmdRicerca As OleDbCommand
         Dim ss As String
         Dim datDal, datAl As Object
@@ -383,6 +390,7 @@ L1:     If Err.Number <> 0 Then
         CmdRicerca.Parameters.AddWithValue("?", TextBox7.Text)
         CmdRicerca.Parameters.AddWithValue("?", TextBox6.Text)
         da15 = CmdRicerca.ExecuteScalar
+        salvataggioRiuscito = True
         If objConnection.State = ConnectionState.Open Then
             objConnection.Close()
         End If
