@@ -12,12 +12,13 @@ Partial Public Class SchedaCliente
 
 
         Dim indice As Integer = 0
+        Dim notaoriginale As String = TextBox73.Text
         TextBox73.Text = TextBox73.Text.Replace("'", "''")
         For indice = 0 To 3
-            If TextBox73.Text.Length - 250 * indice > 250 Then
-                network(indice) = TextBox73.Text.Substring(250 * indice, 250)
+            If notaoriginale.Length - 250 * indice > 250 Then
+                network(indice) = notaoriginale.Substring(250 * indice, 250).Replace("'", "''")
             Else
-                network(indice) = TextBox73.Text.Substring(250 * indice, TextBox73.Text.Length - 250 * indice)
+                network(indice) = notaoriginale.Substring(250 * indice, notaoriginale.Length - 250 * indice).Replace("'", "''")
                 Exit For
             End If
         Next
@@ -141,6 +142,7 @@ Partial Public Class SchedaCliente
         'RBaseD(9),DiametroD(10),ProduttoreS(11),ModelloS(12),SperaS(13),CilindroS(14),AsseS (15),RBaseS  (16),DiametroS (17),Note1 (18),Note2 (19),
         'Note3 (20),Note4 (21)
         'LEGGO I DATI COL READER E LI PASSO A DELLE VARIABILI
+        Try
         myReaderMID.Read()
         DateTimePicker2.Value = myReaderMID.Item(2)
         DateTimePicker3.Value = myReaderMID.Item(3)
@@ -173,18 +175,22 @@ Partial Public Class SchedaCliente
         Try
             TextBox88.Text = myReaderMID.Item(26)
         Catch Ex As Exception
+            TextBox88.Text = ""
         End Try
         Try
             TextBox87.Text = myReaderMID.Item(27)
         Catch Ex As Exception
+            TextBox87.Text = ""
         End Try
 
         TextBox73.Text = myReaderMID.Item(18) & myReaderMID.Item(19) & myReaderMID.Item(20) & myReaderMID.Item(21)
 
+        Finally
         myReaderMID.Close()
         If objConnection.State = ConnectionState.Open Then
             objConnection.Close()
         End If
+        End Try
     End Sub
     Private Sub Button33_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button33.Click
         Principale.Audio("Click")
@@ -218,7 +224,7 @@ Partial Public Class SchedaCliente
                 End If
                 riempilentine()
             Catch ex As Exception
-
+                MsgBox(ex.Message)
             End Try
         End If
     End Sub
