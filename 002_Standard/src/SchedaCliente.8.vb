@@ -54,6 +54,9 @@ Partial Public Class SchedaCliente
 ' jumps straight here, past the close above.
 L0:
         If Err.Number <> 0 Then
+            If objConnection2.State <> ConnectionState.Closed Then
+                objConnection2.Close()
+            End If
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
 
             Dim filePath = Application.StartupPath & "\" & "Error.log"
@@ -109,6 +112,9 @@ L0:
         End If
 L0:
         If Err.Number <> 0 Then
+            If objConnection.State <> ConnectionState.Closed Then
+                objConnection.Close()
+            End If
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
 
             Dim filePath = Application.StartupPath & "\" & "Error.log"
@@ -427,7 +433,7 @@ L3:
 
         If ComboBox3.Text <> "" And TextBox47.Text <> "" Then
             Apri(Function() If(Remota, CType(zDettagliLenteDX, Form), DettagliLenteDX))
-        ElseIf ComboBox1.Text = "" And TextBox47.Text = "" Then
+        ElseIf ComboBox3.Text = "" And TextBox47.Text = "" Then
             MsgBox("Nessuna lente selezionata.", MsgBoxStyle.Exclamation)
         Else
             If ComboBox3.Text = "" Then
@@ -460,7 +466,7 @@ L3:
         If ComboBox4.Text <> "" And TextBox48.Text <> "" Then
             Apri(Function() If(Remota, CType(zDettagliLenteDS, Form), DettagliLenteDS))
 
-        ElseIf ComboBox1.Text = "" And TextBox48.Text = "" Then
+        ElseIf ComboBox4.Text = "" And TextBox48.Text = "" Then
             MsgBox("Nessuna lente selezionata.", MsgBoxStyle.Exclamation)
         Else
             If ComboBox4.Text = "" Then
@@ -586,11 +592,11 @@ L3:
     ''' <summary>
     ''' Finds the next free 13-digit loyalty card number with a valid EAN-13 check digit and writes
     ''' it to TextBox49. An empty TessereFidelity table starts the search at 1100000000000;
-    ''' otherwise it starts at the highest existing Codice. Under On Error Resume Next a failing
-    ''' statement is skipped, not reported.
+    ''' otherwise it starts at the highest existing Codice. A failing statement jumps to L0, where
+    ''' it is reported and logged.
     ''' </summary>
     Private Sub generaTessera()
-        On Error Resume Next
+        On Error GoTo L0
         Dim objCommand2 As Common.DbCommand
         Dim objDataReader2 As Common.DbDataReader
         Dim strSQL As String
@@ -665,6 +671,16 @@ L3Tfid:
                 igrTfid = 0
             End If
         Next
+L0:
+        If Err.Number <> 0 Then
+            If objConnection.State <> ConnectionState.Closed Then
+                objConnection.Close()
+            End If
+            MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
+
+            Dim filePath = Application.StartupPath & "\" & "Error.log"
+            File.AppendAllText(filePath, Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
+        End If
     End Sub
 
     ''' <summary>
