@@ -228,6 +228,8 @@ handler:
         DR.Close()
         ' The count also chooses singular or plural wording. With zero rows, the edit and delete
         ' buttons are disabled.
+        Button1.Enabled = numrecord > 0
+        Button3.Enabled = numrecord > 0
         If numrecord > 1 Then
             DataGridView1.Rows.Add(numrecord)
             Label17.Text = numrecord & " rappresentanti trovati"
@@ -414,7 +416,7 @@ handler:
             ' the last four; TrimEnd drops a "/" left by a one-digit day or month.
             If Date.TryParse(DataGridView2.Rows(DataGridView2.CurrentRow.Index).Cells(1).Value, newdatareinserimento) Then
                 data = DataGridView2.Rows(DataGridView2.CurrentRow.Index).Cells(1).Value
-                newdatareinserimento = data.Date.Month & "/" & data.Date.Day & "/" & data.Date.Year
+                newdatareinserimento = data.Date
             Else
                 Dim riferimentodata As String
                 riferimentodata = DataGridView2.Rows(DataGridView2.CurrentRow.Index).Cells(1).Value
@@ -422,7 +424,7 @@ handler:
                 Dim anno As String = riferimentodata.Substring(lung - 4, 4)
                 Dim mese As String = riferimentodata.Substring(riferimentodata.IndexOf("/") + 1, 2).ToString.TrimEnd("/")
                 Dim giorno As String = riferimentodata.Substring(0, 2).ToString.TrimEnd("/")
-                newdatareinserimento = mese & "/" & giorno & "/" & anno
+                newdatareinserimento = New Date(CInt(anno), CInt(mese), CInt(giorno))
             End If
             DateTimePicker2.Value = newdatareinserimento
             TextBox17.Text = DataGridView2.Rows(DataGridView2.CurrentRow.Index).Cells(2).Value
@@ -541,6 +543,8 @@ handler:
                 End If
                 DataGridView2.Rows.Clear()
                 riempistorico()
+            Case Else
+                Exit Sub
         End Select
 
         If objConnection.State = ConnectionState.Closed Then
@@ -577,10 +581,14 @@ handler:
     End Sub
 
     ''' <summary>
-    ''' Trailing spaces are trimmed as the user types. An empty company name disables Button2.
+    ''' Trailing spaces are trimmed when the box is not being typed in. An empty company name disables Button2.
     ''' </summary>
-    Private Sub TextBox1_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox1.TextChanged
+    Private Sub TextBox1_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox1.Leave
         TextBox1.Text = TextBox1.Text.TrimEnd(" ")
+    End Sub
+
+    Private Sub TextBox1_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox1.TextChanged
+        If Not TextBox1.Focused Then TextBox1.Text = TextBox1.Text.TrimEnd(" ")
         If TextBox1.Text = "" Then
             Button2.Enabled = False
         Else
