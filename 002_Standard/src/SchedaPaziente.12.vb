@@ -127,8 +127,6 @@ Partial Public Class SchedaPaziente
         Dim object_sql As OleDbCommand
         Dim objReader As OleDbDataAdapter
 
-        Dim IDRefrazione As Integer = RicavaIDRefrazione()
-
         Dim sSQL = "UPDATE OC_Esame_Obiettivo SET Data=#" & DateTimePickerEsameObiettivo.Value.Date.Month & "/" & DateTimePickerEsameObiettivo.Value.Date.Day & "/" & DateTimePickerEsameObiettivo.Value.Date.Year & "#,"
         sSQL = sSQL & "Annesi_OD='" & TextBoxAnnesi_OD.Text.Replace("'", "''") & "', Congiuntiva_OD='" & TextBoxCongiuntiva_OD.Text.Replace("'", "''") & "',"
         sSQL = sSQL & "Cornea_OD='" & TextBoxCornea_OD.Text.Replace("'", "''") & "', Camera_anteriore_OD='" & TextBoxCamera_anteriore_OD.Text.Replace("'", "''") & "',"
