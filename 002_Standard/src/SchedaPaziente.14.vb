@@ -251,6 +251,10 @@ Partial Public Class SchedaPaziente
     ''' </summary>
     Private Sub Button11_Click(sender As System.Object, e As System.EventArgs) Handles Button11.Click
         If MsgBox("Modificare i dati ?", MsgBoxStyle.YesNo) = MsgBoxResult.No Then Exit Sub
+        If ComboBoxPachimetriaID.Text = "0" Then
+            MsgBox("Nessuna Pachimetria selezionata.", MsgBoxStyle.Exclamation)
+            Exit Sub
+        End If
         Call ModificaPachimetria()
         Call SaveOperazioni(TextBox1.Text & " " & TextBox2.Text & " - Pachimetria Modificata.")
         MsgBox("Pachimetria Modificata.", MsgBoxStyle.Information)
@@ -258,6 +262,10 @@ Partial Public Class SchedaPaziente
 
     Private Sub Button17_Click(sender As System.Object, e As System.EventArgs) Handles Button17.Click
         If MsgBox("Modificare i dati ?", MsgBoxStyle.YesNo) = MsgBoxResult.No Then Exit Sub
+        If ComboBoxGonioscopiaID.Text = "0" Then
+            MsgBox("Nessuna Gonioscopia selezionata.", MsgBoxStyle.Exclamation)
+            Exit Sub
+        End If
         Call ModificaGonioscopia()
         Call SaveOperazioni(TextBox1.Text & " " & TextBox2.Text & " - Gonioscopia Modificata.")
         MsgBox("Gonioscopia Modificata.", MsgBoxStyle.Information)
@@ -265,6 +273,10 @@ Partial Public Class SchedaPaziente
 
     Private Sub Button20_Click(sender As System.Object, e As System.EventArgs) Handles Button20.Click
         If MsgBox("Modificare i dati ?", MsgBoxStyle.YesNo) = MsgBoxResult.No Then Exit Sub
+        If ComboBoxTestHessLancasterID.Text = "0" Then
+            MsgBox("Nessun Test Hess Lancaster selezionato.", MsgBoxStyle.Exclamation)
+            Exit Sub
+        End If
         Call ModificaTestHessLancaster()
         Call SaveOperazioni(TextBox1.Text & " " & TextBox2.Text & " - Test Hess Lancaster Modificato.")
         MsgBox("Test Hess Lancaster Modificato.", MsgBoxStyle.Information)
@@ -272,6 +284,10 @@ Partial Public Class SchedaPaziente
 
     Private Sub Button23_Click(sender As System.Object, e As System.EventArgs) Handles Button23.Click
         If MsgBox("Modificare i dati ?", MsgBoxStyle.YesNo) = MsgBoxResult.No Then Exit Sub
+        If ComboBoxOCTID.Text = "0" Then
+            MsgBox("Nessun OCT selezionato.", MsgBoxStyle.Exclamation)
+            Exit Sub
+        End If
         Call ModificaOCT()
         Call SaveOperazioni(TextBox1.Text & " " & TextBox2.Text & " - OCT Modificato.")
         MsgBox("OCT Modificato.", MsgBoxStyle.Information)
@@ -279,6 +295,10 @@ Partial Public Class SchedaPaziente
 
     Private Sub Button27_Click(sender As System.Object, e As System.EventArgs) Handles Button27.Click
         If MsgBox("Modificare i dati ?", MsgBoxStyle.YesNo) = MsgBoxResult.No Then Exit Sub
+        If ComboBoxCampoVisivoID.Text = "0" Then
+            MsgBox("Nessun Campo Visivo selezionato.", MsgBoxStyle.Exclamation)
+            Exit Sub
+        End If
         Call ModificaCampoVisivo()
         Call SaveOperazioni(TextBox1.Text & " " & TextBox2.Text & " - Campo Visivo Modificato.")
         MsgBox("Campo Visivo Modificato.", MsgBoxStyle.Information)
@@ -286,6 +306,10 @@ Partial Public Class SchedaPaziente
 
     Private Sub Button30_Click(sender As System.Object, e As System.EventArgs) Handles Button30.Click
         If MsgBox("Modificare i dati ?", MsgBoxStyle.YesNo) = MsgBoxResult.No Then Exit Sub
+        If ComboBoxTopografiaID.Text = "0" Then
+            MsgBox("Nessuna Topografia selezionata.", MsgBoxStyle.Exclamation)
+            Exit Sub
+        End If
         Call ModificaTopografia()
         Call SaveOperazioni(TextBox1.Text & " " & TextBox2.Text & " - Topografia Modificata.")
         MsgBox("Topografia Modificata.", MsgBoxStyle.Information)
@@ -299,9 +323,8 @@ Partial Public Class SchedaPaziente
         If objConnection.State = ConnectionState.Closed Then objConnection.Open()
         Dim sql As Object
 
-        ' Unlike the INSERT, the date here is concatenated with the default string conversion of
-        ' Value.Date.
-        sql = "UPDATE OC_Pachimetria SET Data=#" & DateTimePickerPachimetria.Value.Date & "#,"
+        ' As in the INSERT, the date here is written month first.
+        sql = "UPDATE OC_Pachimetria SET Data=#" & DateTimePickerPachimetria.Value.Month & "/" & DateTimePickerPachimetria.Value.Day & "/" & DateTimePickerPachimetria.Value.Year & "#,"
         sql = sql & "Valore_OD=?,Valore_OS=?"
         ' ID is the record's own key, not IDCliente, so exactly the row chosen in the combo is
         ' targeted.
@@ -311,8 +334,8 @@ Partial Public Class SchedaPaziente
         ' parameter added in the same spot as its ? in the SQL.
         objCommand.Parameters.AddWithValue("@Valore_OD", TextBoxPachimetria_OD.Text)
         objCommand.Parameters.AddWithValue("@Valore_OS", TextBoxPachimetria_OS.Text)
-        ' The record key is bound from the ID combo's text. After NuovaPachimetria it is "0", so
-        ' editing a cleared screen runs the UPDATE with ID 0.
+        ' The record key is bound from the ID combo's text. After NuovaPachimetria it is "0", and
+        ' Button11 does not call this routine in that case.
         objCommand.Parameters.AddWithValue("@ID", ComboBoxPachimetriaID.Text)
         Dim result As OleDbDataAdapter = objCommand.ExecuteScalar
 
@@ -323,7 +346,7 @@ Partial Public Class SchedaPaziente
         If objConnection.State = ConnectionState.Closed Then objConnection.Open()
         Dim sql As Object
 
-        sql = "UPDATE OC_Gonioscopia SET Data=#" & DateTimePickerGonioscopia.Value.Date & "#,"
+        sql = "UPDATE OC_Gonioscopia SET Data=#" & DateTimePickerGonioscopia.Value.Month & "/" & DateTimePickerGonioscopia.Value.Day & "/" & DateTimePickerGonioscopia.Value.Year & "#,"
         sql = sql & "Valore_OD=?,Valore_OS=?"
         sql = sql & " WHERE ID=?"
         Dim objCommand As New OleDbCommand(sql, objConnection)
@@ -340,7 +363,7 @@ Partial Public Class SchedaPaziente
         If objConnection.State = ConnectionState.Closed Then objConnection.Open()
         Dim sql As Object
 
-        sql = "UPDATE OC_Test_Hess_Lancaster SET Data=#" & DateTimePickerTestHessLancaster.Value.Date & "#,"
+        sql = "UPDATE OC_Test_Hess_Lancaster SET Data=#" & DateTimePickerTestHessLancaster.Value.Month & "/" & DateTimePickerTestHessLancaster.Value.Day & "/" & DateTimePickerTestHessLancaster.Value.Year & "#,"
         sql = sql & "Valore_OD=?,Valore_OS=?"
         sql = sql & " WHERE ID=?"
         Dim objCommand As New OleDbCommand(sql, objConnection)
@@ -357,7 +380,7 @@ Partial Public Class SchedaPaziente
         If objConnection.State = ConnectionState.Closed Then objConnection.Open()
         Dim sql As Object
 
-        sql = "UPDATE OC_OCT SET Data=#" & DateTimePickerOCT.Value.Date & "#,"
+        sql = "UPDATE OC_OCT SET Data=#" & DateTimePickerOCT.Value.Month & "/" & DateTimePickerOCT.Value.Day & "/" & DateTimePickerOCT.Value.Year & "#,"
         sql = sql & "Valore_OD=?,Valore_OS=?"
         sql = sql & " WHERE ID=?"
         Dim objCommand As New OleDbCommand(sql, objConnection)
@@ -374,7 +397,7 @@ Partial Public Class SchedaPaziente
         If objConnection.State = ConnectionState.Closed Then objConnection.Open()
         Dim sql As Object
 
-        sql = "UPDATE OC_Campo_Visivo SET Data=#" & DateTimePickerCampoVisivo.Value.Date & "#,"
+        sql = "UPDATE OC_Campo_Visivo SET Data=#" & DateTimePickerCampoVisivo.Value.Month & "/" & DateTimePickerCampoVisivo.Value.Day & "/" & DateTimePickerCampoVisivo.Value.Year & "#,"
         sql = sql & "Valore_OD=?,Valore_OS=?"
         sql = sql & " WHERE ID=?"
         Dim objCommand As New OleDbCommand(sql, objConnection)
@@ -391,7 +414,7 @@ Partial Public Class SchedaPaziente
         If objConnection.State = ConnectionState.Closed Then objConnection.Open()
         Dim sql As Object
 
-        sql = "UPDATE OC_Topografia SET Data=#" & DateTimePickerTopografia.Value.Date & "#,"
+        sql = "UPDATE OC_Topografia SET Data=#" & DateTimePickerTopografia.Value.Month & "/" & DateTimePickerTopografia.Value.Day & "/" & DateTimePickerTopografia.Value.Year & "#,"
         sql = sql & "Valore_OD=?,Valore_OS=?"
         sql = sql & " WHERE ID=?"
         Dim objCommand As New OleDbCommand(sql, objConnection)
