@@ -8,6 +8,10 @@ Partial Public Class SchedaPaziente
     Private Sub Button42_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button42.Click
         ' Only a No answer stops here, and nothing has been deleted or logged at that point.
         If MsgBox("Eliminare definitivamente la Pachimetria?", MsgBoxStyle.YesNo) = MsgBoxResult.No Then Exit Sub
+        If ComboBoxPachimetriaID.Text = "0" Then
+            MsgBox("Nessuna Pachimetria selezionata.", MsgBoxStyle.Exclamation)
+            Exit Sub
+        End If
         EliminaPachimetria()
         ' The log line is written only after the delete call returns, so an exception in the
         ' delete leaves no entry. It joins TextBox1 and TextBox2 with a space, e.g. "A B -
@@ -24,6 +28,10 @@ Partial Public Class SchedaPaziente
     ''' </summary>
     Private Sub Button37_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button37.Click
         If MsgBox("Eliminare definitivamente la Gonioscopia?", MsgBoxStyle.YesNo) = MsgBoxResult.No Then Exit Sub
+        If ComboBoxGonioscopiaID.Text = "0" Then
+            MsgBox("Nessuna Gonioscopia selezionata.", MsgBoxStyle.Exclamation)
+            Exit Sub
+        End If
         EliminaGonioscopia()
         SaveOperazioni(TextBox1.Text + " " + TextBox2.Text + " - Gonioscopia Eliminata.")
         MsgBox("Gonioscopia Eliminata.", MsgBoxStyle.Information)
@@ -36,6 +44,10 @@ Partial Public Class SchedaPaziente
     ''' </summary>
     Private Sub Button38_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button38.Click
         If MsgBox("Eliminare definitivamente la Test Hess Lancaster?", MsgBoxStyle.YesNo) = MsgBoxResult.No Then Exit Sub
+        If ComboBoxTestHessLancasterID.Text = "0" Then
+            MsgBox("Nessun Test Hess Lancaster selezionato.", MsgBoxStyle.Exclamation)
+            Exit Sub
+        End If
         EliminaTestHessLancaster()
         SaveOperazioni(TextBox1.Text + " " + TextBox2.Text + " - Test Hess Lancaster Eliminato.")
         MsgBox("Test Hess Lancaster Eliminato.", MsgBoxStyle.Information)
@@ -48,6 +60,10 @@ Partial Public Class SchedaPaziente
     ''' </summary>
     Private Sub Button39_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button39.Click
         If MsgBox("Eliminare definitivamente la OCT?", MsgBoxStyle.YesNo) = MsgBoxResult.No Then Exit Sub
+        If ComboBoxOCTID.Text = "0" Then
+            MsgBox("Nessun OCT selezionato.", MsgBoxStyle.Exclamation)
+            Exit Sub
+        End If
         EliminaOCT()
         SaveOperazioni(TextBox1.Text + " " + TextBox2.Text + " - OCT Eliminato.")
         MsgBox("OCT Eliminato.", MsgBoxStyle.Information)
@@ -60,6 +76,10 @@ Partial Public Class SchedaPaziente
     ''' </summary>
     Private Sub Button40_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button40.Click
         If MsgBox("Eliminare definitivamente la Campo Visivo?", MsgBoxStyle.YesNo) = MsgBoxResult.No Then Exit Sub
+        If ComboBoxCampoVisivoID.Text = "0" Then
+            MsgBox("Nessun Campo Visivo selezionato.", MsgBoxStyle.Exclamation)
+            Exit Sub
+        End If
         EliminaCampoVisivo()
         SaveOperazioni(TextBox1.Text + " " + TextBox2.Text + " - Campo Visivo Eliminato.")
         MsgBox("Campo Visivo Eliminato.", MsgBoxStyle.Information)
@@ -72,6 +92,10 @@ Partial Public Class SchedaPaziente
     ''' </summary>
     Private Sub Button41_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button41.Click
         If MsgBox("Eliminare definitivamente la Topografia?", MsgBoxStyle.YesNo) = MsgBoxResult.No Then Exit Sub
+        If ComboBoxTopografiaID.Text = "0" Then
+            MsgBox("Nessuna Topografia selezionata.", MsgBoxStyle.Exclamation)
+            Exit Sub
+        End If
         EliminaTopografia()
         SaveOperazioni(TextBox1.Text + " " + TextBox2.Text + " - Topografia Eliminata.")
         MsgBox("Topografia Eliminata.", MsgBoxStyle.Information)
@@ -226,9 +250,9 @@ Partial Public Class SchedaPaziente
                 ComboBoxCoverTestID.Items.Add(rd1(0))
             Next
             rd1.Close()
-            ' SelectionStart is used as the index. When it is 0 this selects the newest entry and
-            ' raises SelectedIndexChanged, which moves ComboBoxCoverTestID to the same row.
-            ComboBoxCoverTest.SelectedIndex = ComboBoxCoverTest.SelectionStart
+            ' Index 0 selects the newest entry and raises SelectedIndexChanged, which moves
+            ' ComboBoxCoverTestID to the same row.
+            ComboBoxCoverTest.SelectedIndex = 0
         Else
             ' With no rows the combo is disabled and shows a placeholder. ID "0" marks that no
             ' saved record is selected, the same value NuovaCoverTest sets.
@@ -270,7 +294,7 @@ Partial Public Class SchedaPaziente
                 ComboBoxCoverTestID2.Items.Add(rd1(0))
             Next
             rd1.Close()
-            ComboBoxCoverTest2.SelectedIndex = ComboBoxCoverTest2.SelectionStart
+            ComboBoxCoverTest2.SelectedIndex = 0
         Else
             ComboBoxCoverTest2.Enabled = False
             ComboBoxCoverTest2.Text = "Nessun Cover Test"
@@ -308,7 +332,7 @@ Partial Public Class SchedaPaziente
                 ComboBoxMotilitàOculoEstrinsecaID.Items.Add(rd1(0))
             Next
             rd1.Close()
-            ComboBoxMotilitàOculoEstrinseca.SelectedIndex = ComboBoxMotilitàOculoEstrinseca.SelectionStart
+            ComboBoxMotilitàOculoEstrinseca.SelectedIndex = 0
         Else
             ComboBoxMotilitàOculoEstrinseca.Enabled = False
             ComboBoxMotilitàOculoEstrinseca.Text = "Nessun Motilità Oculo Estrinseca"
@@ -346,7 +370,7 @@ Partial Public Class SchedaPaziente
                 ComboBoxPuntoProssimoConvergenzaID.Items.Add(rd1(0))
             Next
             rd1.Close()
-            ComboBoxPuntoProssimoConvergenza.SelectedIndex = ComboBoxPuntoProssimoConvergenza.SelectionStart
+            ComboBoxPuntoProssimoConvergenza.SelectedIndex = 0
         Else
             ComboBoxPuntoProssimoConvergenza.Enabled = False
             ComboBoxPuntoProssimoConvergenza.Text = "Nessun Punto Prossimo di Convergenza"
@@ -384,7 +408,7 @@ Partial Public Class SchedaPaziente
                 ComboBoxLangIIID.Items.Add(rd1(0))
             Next
             rd1.Close()
-            ComboBoxLangII.SelectedIndex = ComboBoxLangII.SelectionStart
+            ComboBoxLangII.SelectedIndex = 0
         Else
             ComboBoxLangII.Enabled = False
             ComboBoxLangII.Text = "Nessun Lang II"
@@ -422,7 +446,7 @@ Partial Public Class SchedaPaziente
                 ComboBoxTestIshiharaID.Items.Add(rd1(0))
             Next
             rd1.Close()
-            ComboBoxTestIshihara.SelectedIndex = ComboBoxTestIshihara.SelectionStart
+            ComboBoxTestIshihara.SelectedIndex = 0
         Else
             ComboBoxTestIshihara.Enabled = False
             ComboBoxTestIshihara.Text = "Nessun Test Ishihara"
@@ -461,7 +485,7 @@ Partial Public Class SchedaPaziente
                 ComboBoxNoteOrtotticaID.Items.Add(rd1(0))
             Next
             rd1.Close()
-            ComboBoxNoteOrtottica.SelectedIndex = ComboBoxNoteOrtottica.SelectionStart
+            ComboBoxNoteOrtottica.SelectedIndex = 0
         Else
             ComboBoxNoteOrtottica.Enabled = False
             ComboBoxNoteOrtottica.Text = "Nessuna Nota"
