@@ -97,6 +97,10 @@ Partial Public Class SchedaPaziente
     Private Sub Button47_Click(sender As Object, e As EventArgs) Handles Button47.Click
         If MsgBox("Modificare i dati ?", vbYesNo) = MsgBoxResult.No Then Exit Sub
 
+        If ComboBoxCoverTestID.Text = "0" Then
+            MsgBox("Nessun Cover Test selezionato.", MsgBoxStyle.Exclamation)
+            Exit Sub
+        End If
         ' No reload follows the update, unlike the save and delete handlers.
         ModificaCoverTest()
 
@@ -108,6 +112,10 @@ Partial Public Class SchedaPaziente
     Private Sub Button56_Click(sender As Object, e As EventArgs) Handles Button56.Click
         If MsgBox("Modificare i dati ?", vbYesNo) = MsgBoxResult.No Then Exit Sub
 
+        If ComboBoxMotilitàOculoEstrinsecaID.Text = "0" Then
+            MsgBox("Nessuna Motilità Oculo Estrinseca selezionata.", MsgBoxStyle.Exclamation)
+            Exit Sub
+        End If
         ModificaMotilitàOculoEstrinseca()
 
         SaveOperazioni(TextBox1.Text & " " & TextBox2.Text & " - Motilità Oculo Estrinseca Modificata.")
@@ -120,6 +128,10 @@ Partial Public Class SchedaPaziente
     Private Sub Button52_Click(sender As Object, e As EventArgs) Handles Button52.Click
         If MsgBox("Modificare i dati ?", vbYesNo) = MsgBoxResult.No Then Exit Sub
 
+        If ComboBoxPuntoProssimoConvergenzaID.Text = "0" Then
+            MsgBox("Nessun Punto Prossimo di Convergenza selezionato.", MsgBoxStyle.Exclamation)
+            Exit Sub
+        End If
         ModificaPuntoProssimoConvergenza()
 
         SaveOperazioni(TextBox1.Text & " " & TextBox2.Text & " - Punto Prossimo di Convergenza Modificato.")
@@ -130,6 +142,10 @@ Partial Public Class SchedaPaziente
     Private Sub Button60_Click(sender As Object, e As EventArgs) Handles Button60.Click
         If MsgBox("Modificare i dati ?", vbYesNo) = MsgBoxResult.No Then Exit Sub
 
+        If ComboBoxLangIIID.Text = "0" Then
+            MsgBox("Nessun Lang II selezionato.", MsgBoxStyle.Exclamation)
+            Exit Sub
+        End If
         ModificaLangII()
 
         SaveOperazioni(TextBox1.Text & " " & TextBox2.Text & " - Lang II Modificata.")
@@ -140,6 +156,10 @@ Partial Public Class SchedaPaziente
     Private Sub Button64_Click(sender As Object, e As EventArgs) Handles Button64.Click
         If MsgBox("Modificare i dati ?", vbYesNo) = MsgBoxResult.No Then Exit Sub
 
+        If ComboBoxTestIshiharaID.Text = "0" Then
+            MsgBox("Nessun Test Ishihara selezionato.", MsgBoxStyle.Exclamation)
+            Exit Sub
+        End If
         ModificaTestIshihara()
 
         SaveOperazioni(TextBox1.Text & " " & TextBox2.Text & " - Test Ishihara Modificato.")
@@ -150,6 +170,10 @@ Partial Public Class SchedaPaziente
     Private Sub Button68_Click(sender As Object, e As EventArgs) Handles Button68.Click
         If MsgBox("Modificare i dati ?", vbYesNo) = MsgBoxResult.No Then Exit Sub
 
+        If ComboBoxNoteOrtotticaID.Text = "0" Then
+            MsgBox("Nessuna Nota selezionata.", MsgBoxStyle.Exclamation)
+            Exit Sub
+        End If
         ModificaNoteOrtottica()
 
         SaveOperazioni(TextBox1.Text & " " & TextBox2.Text & " - Note Ortottica Modificate.")
@@ -162,6 +186,10 @@ Partial Public Class SchedaPaziente
         ' and the log untouched.
         If MsgBox("Eliminare definitivamente la Cover Test?", vbYesNo) = MsgBoxResult.No Then Exit Sub
 
+        If ComboBoxCoverTestID.Text = "0" Then
+            MsgBox("Nessun Cover Test selezionato.", MsgBoxStyle.Exclamation)
+            Exit Sub
+        End If
         EliminaCoverTest()
 
         SaveOperazioni(TextBox1.Text & " " & TextBox2.Text & " - Cover Test da Lontano Eliminato.")
@@ -178,6 +206,10 @@ Partial Public Class SchedaPaziente
     Private Sub Button54_Click(sender As Object, e As EventArgs) Handles Button54.Click
         If MsgBox("Eliminare definitivamente la Motilità Oculo Estrinseca?", vbYesNo) = MsgBoxResult.No Then Exit Sub
 
+        If ComboBoxMotilitàOculoEstrinsecaID.Text = "0" Then
+            MsgBox("Nessuna Motilità Oculo Estrinseca selezionata.", MsgBoxStyle.Exclamation)
+            Exit Sub
+        End If
         EliminaMotilitàOculoEstrinseca()
 
         SaveOperazioni(TextBox1.Text & " " & TextBox2.Text & " - Motilità Oculo Estrinseca Eliminata.")
@@ -191,6 +223,10 @@ Partial Public Class SchedaPaziente
     Private Sub Button50_Click(sender As Object, e As EventArgs) Handles Button50.Click
         If MsgBox("Eliminare definitivamente la Punto Prossimo di Convergenza?", vbYesNo) = MsgBoxResult.No Then Exit Sub
 
+        If ComboBoxPuntoProssimoConvergenzaID.Text = "0" Then
+            MsgBox("Nessun Punto Prossimo di Convergenza selezionato.", MsgBoxStyle.Exclamation)
+            Exit Sub
+        End If
         EliminaPuntoProssimoConvergenza()
 
         SaveOperazioni(TextBox1.Text & " " & TextBox2.Text & " - Punto Prossimo di Convergenza Eliminato.")
@@ -204,6 +240,10 @@ Partial Public Class SchedaPaziente
     Private Sub Button58_Click(sender As Object, e As EventArgs) Handles Button58.Click
         If MsgBox("Eliminare definitivamente la Lang II?", vbYesNo) = MsgBoxResult.No Then Exit Sub
 
+        If ComboBoxLangIIID.Text = "0" Then
+            MsgBox("Nessun Lang II selezionato.", MsgBoxStyle.Exclamation)
+            Exit Sub
+        End If
         EliminaLangII()
 
         SaveOperazioni(TextBox1.Text & " " & TextBox2.Text & " - Lang II Eliminata.")
@@ -217,6 +257,10 @@ Partial Public Class SchedaPaziente
     Private Sub Button62_Click(sender As Object, e As EventArgs) Handles Button62.Click
         If MsgBox("Eliminare definitivamente la Test Ishihara?", vbYesNo) = MsgBoxResult.No Then Exit Sub
 
+        If ComboBoxTestIshiharaID.Text = "0" Then
+            MsgBox("Nessun Test Ishihara selezionato.", MsgBoxStyle.Exclamation)
+            Exit Sub
+        End If
         EliminaTestIshihara()
 
         SaveOperazioni(TextBox1.Text & " " & TextBox2.Text & " - Test Ishihara Eliminata.")
@@ -230,6 +274,10 @@ Partial Public Class SchedaPaziente
     Private Sub Button66_Click(sender As Object, e As EventArgs) Handles Button66.Click
         If MsgBox("Eliminare definitivamente la Nota?", vbYesNo) = MsgBoxResult.No Then Exit Sub
 
+        If ComboBoxNoteOrtotticaID.Text = "0" Then
+            MsgBox("Nessuna Nota selezionata.", MsgBoxStyle.Exclamation)
+            Exit Sub
+        End If
         EliminaNoteOrtottica()
 
         SaveOperazioni(TextBox1.Text & " " & TextBox2.Text & " - Note Ortottica Eliminate.")
