@@ -244,8 +244,8 @@ Partial Public Class SchedaPaziente
         strComando = strComando & "Conclusioni, Prescrizione_farmaci_check, Prescrizione_farmaci)"
         strComando = strComando & " VALUES "
         ' "#,0,0," writes the date and then 0 for IDRefrazione and IDEsameObiettivo.
-        strComando = strComando & " (" & ID & ",#" & DateTimePickerDataRefrazione.Value.Month & "/" & _
-            DateTimePickerDataRefrazione.Value.Day & "/" & DateTimePickerDataRefrazione.Value.Year & "#,0,0,"
+        strComando = strComando & " (" & ID & ",#" & DateTimePickerConclusioni.Value.Month & "/" & _
+            DateTimePickerConclusioni.Value.Day & "/" & DateTimePickerConclusioni.Value.Year & "#,0,0,"
         strComando = strComando & "'" & TextBoxConclusioni.Text.Replace("'", "''") & "','" & Check & "','" & _
             TextBoxPrescrizione.Text.Replace("'", "''") & "')"
         Dim cmdSource As OleDbCommand = New OleDbCommand(strComando, objConnection)
@@ -274,7 +274,7 @@ Partial Public Class SchedaPaziente
         Dim Check As String = "S"
         If CheckBoxPrescrizione.Checked = False Then Check = "N"
 
-        ' Unlike the inserts, the date here comes from DateTimePickerConclusioni.
+        ' Unlike the linked inserts, the date here comes from DateTimePickerConclusioni.
         Dim strComando As Object = "UPDATE OC_Prescrizione SET Data=#" & DateTimePickerConclusioni.Value.Month & "/" & _
             DateTimePickerConclusioni.Value.Day & "/" & DateTimePickerConclusioni.Value.Year & "#,"
         strComando = strComando & "Conclusioni='" & TextBoxConclusioni.Text.Replace("'", "''") & "',Prescrizione_farmaci_check='" & Check & "',Prescrizione_Farmaci='" & _
@@ -357,7 +357,7 @@ Partial Public Class SchedaPaziente
 
             ' Setting SelectedIndex raises SelectedIndexChanged, which syncs the ID combo and
             ' loads that prescription.
-            ComboBoxConclusioni.SelectedIndex = ComboBoxConclusioni.SelectionStart
+            ComboBoxConclusioni.SelectedIndex = 0
         Else
             ' With no rows the combo is disabled and the ID is set to "0", the same empty state
             ' NuovoConclusioni uses.
@@ -429,7 +429,7 @@ Partial Public Class SchedaPaziente
 
         TextBoxIDConclusioniRefrazioneAssocita.Text = dataRead(3)
         TextBoxIDConclusioniEsameObiettivoAssociato.Text = dataRead(4)
-        DateTimePickerEsameObiettivo.Value = dataRead(2)
+        DateTimePickerConclusioni.Value = dataRead(2)
         ' Conclusioni must not be Null, because a DBNull cannot be assigned to Text.
         TextBoxConclusioni.Text = dataRead(5)
         ' Any value other than "S" clears the drug text instead of loading column 7.
