@@ -56,12 +56,16 @@ Partial Public Class SchedaPaziente
         objCommand = New OleDbCommand(SQLString, objConnection)
         objCommand.Parameters.Add("@ID", OleDbType.Integer).Value = IDCoverTest
         objDataReader = objCommand.ExecuteReader()
-        objDataReader.Read()
-        DateTimePickerCoverTest.Value = objDataReader.Item(2)
-        TextBoxCoverTest.Text = objDataReader.Item(3)
-        If objConnection.State = ConnectionState.Open Then
-            objConnection.Close()
-        End If
+        Try
+            objDataReader.Read()
+            DateTimePickerCoverTest.Value = objDataReader.Item(2)
+            TextBoxCoverTest.Text = objDataReader.Item(3)
+        Finally
+            objDataReader.Close()
+            If objConnection.State = ConnectionState.Open Then
+                objConnection.Close()
+            End If
+        End Try
 
 
     End Sub
@@ -84,12 +88,16 @@ Partial Public Class SchedaPaziente
         objCommand = New OleDbCommand(SQLString, objConnection)
         objCommand.Parameters.Add("@ID", OleDbType.Integer).Value = IDCoverTest2
         objDataReader = objCommand.ExecuteReader()
-        objDataReader.Read()
-        DateTimePickerCoverTest2.Value = objDataReader.Item(2)
-        TextBoxCoverTest2.Text = objDataReader.Item(3)
-        If objConnection.State = ConnectionState.Open Then
-            objConnection.Close()
-        End If
+        Try
+            objDataReader.Read()
+            DateTimePickerCoverTest2.Value = objDataReader.Item(2)
+            TextBoxCoverTest2.Text = objDataReader.Item(3)
+        Finally
+            objDataReader.Close()
+            If objConnection.State = ConnectionState.Open Then
+                objConnection.Close()
+            End If
+        End Try
 
 
     End Sub
@@ -108,12 +116,16 @@ Partial Public Class SchedaPaziente
         objCommand = New OleDbCommand(SQLString, objConnection)
         objCommand.Parameters.Add("@ID", OleDbType.Integer).Value = IDMotilitàOculoEstrinseca
         objDataReader = objCommand.ExecuteReader()
-        objDataReader.Read()
-        DateTimePickerMotilitàOculoEstrinseca.Value = objDataReader.Item(2)
-        TextBoxMotilitàOculoEstrinseca.Text = objDataReader.Item(3)
-        If objConnection.State = ConnectionState.Open Then
-            objConnection.Close()
-        End If
+        Try
+            objDataReader.Read()
+            DateTimePickerMotilitàOculoEstrinseca.Value = objDataReader.Item(2)
+            TextBoxMotilitàOculoEstrinseca.Text = objDataReader.Item(3)
+        Finally
+            objDataReader.Close()
+            If objConnection.State = ConnectionState.Open Then
+                objConnection.Close()
+            End If
+        End Try
 
 
     End Sub
@@ -132,12 +144,16 @@ Partial Public Class SchedaPaziente
         objCommand = New OleDbCommand(SQLString, objConnection)
         objCommand.Parameters.Add("@ID", OleDbType.Integer).Value = IDPuntoProssimoConvergenza
         objDataReader = objCommand.ExecuteReader()
-        objDataReader.Read()
-        DateTimePickerPuntoProssimoConvergenza.Value = objDataReader.Item(2)
-        TextBoxPuntoProssimoConvergenza.Text = objDataReader.Item(3)
-        If objConnection.State = ConnectionState.Open Then
-            objConnection.Close()
-        End If
+        Try
+            objDataReader.Read()
+            DateTimePickerPuntoProssimoConvergenza.Value = objDataReader.Item(2)
+            TextBoxPuntoProssimoConvergenza.Text = objDataReader.Item(3)
+        Finally
+            objDataReader.Close()
+            If objConnection.State = ConnectionState.Open Then
+                objConnection.Close()
+            End If
+        End Try
 
 
     End Sub
@@ -160,12 +176,16 @@ Partial Public Class SchedaPaziente
         objCommand = New OleDbCommand(SQLString, objConnection)
         objCommand.Parameters.Add("@ID", OleDbType.Integer).Value = IDLangII
         objDataReader = objCommand.ExecuteReader()
-        objDataReader.Read()
-        DateTimePickerLangII.Value = objDataReader.Item(2)
-        TextBoxLangII.Text = objDataReader.Item(3)
-        If objConnection.State = ConnectionState.Open Then
-            objConnection.Close()
-        End If
+        Try
+            objDataReader.Read()
+            DateTimePickerLangII.Value = objDataReader.Item(2)
+            TextBoxLangII.Text = objDataReader.Item(3)
+        Finally
+            objDataReader.Close()
+            If objConnection.State = ConnectionState.Open Then
+                objConnection.Close()
+            End If
+        End Try
 
 
     End Sub
@@ -188,12 +208,16 @@ Partial Public Class SchedaPaziente
         objCommand = New OleDbCommand(SQLString, objConnection)
         objCommand.Parameters.Add("@ID", OleDbType.Integer).Value = IDTestIshihara
         objDataReader = objCommand.ExecuteReader()
-        objDataReader.Read()
-        DateTimePickerTestIshihara.Value = objDataReader.Item(2)
-        TextBoxTestIshihara.Text = objDataReader.Item(3)
-        If objConnection.State = ConnectionState.Open Then
-            objConnection.Close()
-        End If
+        Try
+            objDataReader.Read()
+            DateTimePickerTestIshihara.Value = objDataReader.Item(2)
+            TextBoxTestIshihara.Text = objDataReader.Item(3)
+        Finally
+            objDataReader.Close()
+            If objConnection.State = ConnectionState.Open Then
+                objConnection.Close()
+            End If
+        End Try
 
 
     End Sub
@@ -216,12 +240,16 @@ Partial Public Class SchedaPaziente
         objCommand = New OleDbCommand(SQLString, objConnection)
         objCommand.Parameters.Add("@ID", OleDbType.Integer).Value = IDNoteOrtottica
         objDataReader = objCommand.ExecuteReader()
-        objDataReader.Read()
-        DateTimePickerNoteOrtottica.Value = objDataReader.Item(2)
-        TextBoxNoteOrtottica.Text = objDataReader.Item(3)
-        If objConnection.State = ConnectionState.Open Then
-            objConnection.Close()
-        End If
+        Try
+            objDataReader.Read()
+            DateTimePickerNoteOrtottica.Value = objDataReader.Item(2)
+            TextBoxNoteOrtottica.Text = objDataReader.Item(3)
+        Finally
+            objDataReader.Close()
+            If objConnection.State = ConnectionState.Open Then
+                objConnection.Close()
+            End If
+        End Try
 
 
     End Sub
@@ -442,9 +470,8 @@ Partial Public Class SchedaPaziente
 
         Dim VIRGOLETTAKK As String
         VIRGOLETTAKK = ""
-        ' The leading line break is added only when TextBoxPrecompilati is not empty. The content
-        ' of TextBoxPrescrizione does not affect it.
-        If TextBoxPrecompilati.Text <> "" Then
+        ' The leading line break is added only when TextBoxPrescrizione is not empty.
+        If TextBoxPrescrizione.Text <> "" Then
             VIRGOLETTAKK = vbCrLf
         End If
 
@@ -775,88 +802,88 @@ Partial Public Class SchedaPaziente
 
             Case "Annesi_OD", "Annesi_OS"
 
-                MenuAnnesi.Items.Add(TextBoxPrecompilati.Text.Replace("'", "''"))
+                MenuAnnesi.Items.Add(TextBoxPrecompilati.Text)
 
             Case "Congiuntiva_OD", "Congiuntiva_OS"
 
-                MenuCongiuntiva.Items.Add(TextBoxPrecompilati.Text.Replace("'", "''"))
+                MenuCongiuntiva.Items.Add(TextBoxPrecompilati.Text)
 
             Case "Cornea_OD", "Cornea_OS"
 
-                MenuCornea.Items.Add(TextBoxPrecompilati.Text.Replace("'", "''"))
+                MenuCornea.Items.Add(TextBoxPrecompilati.Text)
 
             Case "Camera_Anteriore_OD", "Camera_Anteriore_OS"
 
-                MenuCameraAnteriore.Items.Add(TextBoxPrecompilati.Text.Replace("'", "''"))
+                MenuCameraAnteriore.Items.Add(TextBoxPrecompilati.Text)
 
             Case "Iride_OD", "Iride_OS"
 
-                MenuIride.Items.Add(TextBoxPrecompilati.Text.Replace("'", "''"))
+                MenuIride.Items.Add(TextBoxPrecompilati.Text)
 
             Case "Pupilla_OD", "Pupilla_OS"
 
-                MenuPupilla.Items.Add(TextBoxPrecompilati.Text.Replace("'", "''"))
+                MenuPupilla.Items.Add(TextBoxPrecompilati.Text)
 
             Case "Cristallino_OD", "Cristallino_OS"
 
-                MenuCristallino.Items.Add(TextBoxPrecompilati.Text.Replace("'", "''"))
+                MenuCristallino.Items.Add(TextBoxPrecompilati.Text)
 
             Case "Fundus_OD", "Fundus_OS"
 
-                MenuFundus.Items.Add(TextBoxPrecompilati.Text.Replace("'", "''"))
+                MenuFundus.Items.Add(TextBoxPrecompilati.Text)
 
             Case "Gonioscopia_OD", "Gonioscopia_OS"
 
-                MenuGonioscopia.Items.Add(TextBoxPrecompilati.Text.Replace("'", "''"))
+                MenuGonioscopia.Items.Add(TextBoxPrecompilati.Text)
 
             Case "Test_Hess_Lancaster_OD", "Test_Hess_Lancaster_OS"
 
-                MenuTestHessLancaster.Items.Add(TextBoxPrecompilati.Text.Replace("'", "''"))
+                MenuTestHessLancaster.Items.Add(TextBoxPrecompilati.Text)
 
-            Case "OCT_OD", "OCT_OS"
+            Case "OCT_OD", "OCT_OS", "Oct_OD", "Oct_OS"
 
-                MenuOCT.Items.Add(TextBoxPrecompilati.Text.Replace("'", "''"))
+                MenuOCT.Items.Add(TextBoxPrecompilati.Text)
 
             Case "Campo_Visivo_OD", "Campo_Visivo_OS"
 
-                MenuCampoVisivo.Items.Add(TextBoxPrecompilati.Text.Replace("'", "''"))
+                MenuCampoVisivo.Items.Add(TextBoxPrecompilati.Text)
 
             Case "Topografia_OD", "Topografia_OS"
 
-                MenuTopografia.Items.Add(TextBoxPrecompilati.Text.Replace("'", "''"))
+                MenuTopografia.Items.Add(TextBoxPrecompilati.Text)
 
             ' Both cover test distances share MenuCoverTest.
             Case "Cover_Test_Lontano"
 
-                MenuCoverTest.Items.Add(TextBoxPrecompilati.Text.Replace("'", "''"))
+                MenuCoverTest.Items.Add(TextBoxPrecompilati.Text)
 
             Case "Cover_Test_Vicino"
 
-                MenuCoverTest.Items.Add(TextBoxPrecompilati.Text.Replace("'", "''"))
+                MenuCoverTest.Items.Add(TextBoxPrecompilati.Text)
 
             Case "Motilità_Oculo_Estrinseca"
 
-                MenuMotilitàOculoEstrinseca.Items.Add(TextBoxPrecompilati.Text.Replace("'", "''"))
+                MenuMotilitàOculoEstrinseca.Items.Add(TextBoxPrecompilati.Text)
 
             Case "Punto_Prossimo_Convergenza"
 
-                MenuPuntoProssimoConvergenza.Items.Add(TextBoxPrecompilati.Text.Replace("'", "''"))
+                MenuPuntoProssimoConvergenza.Items.Add(TextBoxPrecompilati.Text)
 
             Case "Lang_II"
 
-                MenuLangII.Items.Add(TextBoxPrecompilati.Text.Replace("'", "''"))
+                MenuLangII.Items.Add(TextBoxPrecompilati.Text)
 
             Case "Test_Ishihara"
 
-                MenuTestIshihara.Items.Add(TextBoxPrecompilati.Text.Replace("'", "''"))
+                MenuTestIshihara.Items.Add(TextBoxPrecompilati.Text)
 
             Case "Conclusioni"
 
-                MenuConclusioni.Items.Add(TextBoxPrecompilati.Text.Replace("'", "''"))
+                MenuConclusioni.Items.Add(TextBoxPrecompilati.Text)
 
             Case "Prescrizioni"
 
-                MenuPrescrizioni.Items.Add(TextBoxPrecompilati.Text.Replace("'", "''"))
+                MenuPrescrizioni.Items.Add(TextBoxPrecompilati.Text)
 
         End Select
 
