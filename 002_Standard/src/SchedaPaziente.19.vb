@@ -61,7 +61,7 @@ Partial Public Class SchedaPaziente
                     Case Windows.Forms.MouseButtons.Right
                         MenuTestHessLancaster.Show(Control.MousePosition.X, Control.MousePosition.Y)
                 End Select
-            Case "OCT_OD", "OCT_OS"
+            Case "OCT_OD", "OCT_OS", "Oct_OD", "Oct_OS"
                 Select Case e.Button
                     Case Windows.Forms.MouseButtons.Right
                         MenuOCT.Show(Control.MousePosition.X, Control.MousePosition.Y)
@@ -133,6 +133,7 @@ Partial Public Class SchedaPaziente
         Else
             Panel29.Visible = False
         End If
+        RemoveHandler TextBoxPatologie.MouseClick, AddressOf TextBoxPatologie_MouseClick
         AddHandler TextBoxPatologie.MouseClick, AddressOf TextBoxPatologie_MouseClick
         ' An ID of "0" or an empty ID means no saved record is on screen, so there is nothing to
         ' load. CInt throws if the box holds any other non-numeric text.
@@ -253,7 +254,7 @@ Partial Public Class SchedaPaziente
         TextBoxPrescrizioneID.Text = "0"
         TextBoxPatologiaNome.Text = ""
         TextBoxPatologie.Text = ""
-        ComboBoxCampoPatologia.SelectedIndex = ComboBoxCampoPatologia.SelectionStart
+        ComboBoxCampoPatologia.SelectedIndex = 0
     End Sub
 
     ''' <summary>
