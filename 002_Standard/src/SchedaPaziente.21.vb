@@ -231,6 +231,10 @@ Partial Public Class SchedaPaziente
     End Sub
 
     Private Sub Button75_Click(sender As Object, e As EventArgs) Handles Button75.Click
+        If PictureBoxINSAllegato.Image Is Nothing Then
+            MsgBox("File Non valido", vbCritical)
+            Exit Sub
+        End If
         If MsgBox("Inserire L'immagine allegato?", vbYesNo) = MsgBoxResult.No Then Exit Sub
         Call InserisciAllegato()
         ' The grid is reloaded before the date picker is reset, so a checked date search still
@@ -411,7 +415,9 @@ Partial Public Class SchedaPaziente
 
     Public Function byteArrayToImage(byteArrayIn As Byte()) As Image
         Using mStream As New MemoryStream(byteArrayIn)
-            Return Image.FromStream(mStream)
+            Using img As Image = Image.FromStream(mStream)
+                Return New Bitmap(img)
+            End Using
         End Using
     End Function
 
@@ -558,10 +564,10 @@ Partial Public Class SchedaPaziente
                 ComboBoxPatologiaID.Items.Add(Rs_I(0))
             Next
             Rs_I.Close()
-            ComboBoxPatologiaEO.SelectedIndex = ComboBoxPatologiaEO.SelectionStart
-            ComboBoxPatologiaAE.SelectedIndex = ComboBoxPatologiaAE.SelectionStart
-            ComboBoxPatologiaVO.SelectedIndex = ComboBoxPatologiaVO.SelectionStart
-            ComboBoxPatologiaP.SelectedIndex = ComboBoxPatologiaP.SelectionStart
+            ComboBoxPatologiaEO.SelectedIndex = 0
+            ComboBoxPatologiaAE.SelectedIndex = 0
+            ComboBoxPatologiaVO.SelectedIndex = 0
+            ComboBoxPatologiaP.SelectedIndex = 0
         Else
             ComboBoxPatologiaEO.Enabled = False
             ComboBoxPatologiaAE.Enabled = False
