@@ -430,8 +430,8 @@ Partial Public Class SchedaPaziente
 
         If objConnection.State = ConnectionState.Closed Then objConnection.Open()
 
-        If NomeCampo = "Cover_Test_Lontano then" Then NomeCampo = "Cover_Test"
-        If NomeCampo = "Cover_Test_Vicino then" Then NomeCampo = "Cover_Test2"
+        If NomeCampo = "Cover_Test_Lontano" Then NomeCampo = "Cover_Test"
+        If NomeCampo = "Cover_Test_Vicino" Then NomeCampo = "Cover_Test2"
         ' Column names can't be bound as OLE DB parameters, so the field name is concatenated into
         ' the SQL. NomeCampoValido has already limited its characters. For example, "Cornea_OD"
         ' reads [Campo_Cornea_OD_CK] and [Testo_Cornea_OD].
@@ -439,10 +439,9 @@ Partial Public Class SchedaPaziente
         oCmd = New OleDbCommand(ComandoSql, objConnection)
         oCmd.Parameters.AddWithValue("?", ID)
         oReader = oCmd.ExecuteReader()
-        oReader.Read()
         ' The text replaces TextBoxPatologie only when the template's flag column is exactly "S".
         ' Any other value leaves the box as it was.
-        If oReader(1) = "S" Then TextBoxPatologie.Text = oReader(2)
+        If oReader.Read() AndAlso oReader(1).ToString = "S" AndAlso Not IsDBNull(oReader(2)) Then TextBoxPatologie.Text = oReader(2).ToString
         oReader.Close()
 
         If objConnection.State = ConnectionState.Open Then objConnection.Close()
@@ -634,6 +633,10 @@ Partial Public Class SchedaPaziente
     End Sub
     Private Sub Button110_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button110.Click
         If MsgBox("Modificare i dati ?", MsgBoxStyle.YesNo) = MsgBoxResult.No Then Exit Sub
+        If ComboBoxCoverTestID2.Text = "0" Then
+            MsgBox("Nessun Cover Test selezionato.", MsgBoxStyle.Exclamation)
+            Exit Sub
+        End If
         ModificaCoverTest2()
         SaveOperazioni(TextBox1.Text & " " & TextBox2.Text & " - Cover Test da Vicino Modificato.")
         MsgBox("Cover Test Modificato.", MsgBoxStyle.Information)
@@ -666,6 +669,10 @@ Partial Public Class SchedaPaziente
     Private Sub Button108_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button108.Click
         If MsgBox("Eliminare definitivamente la Cover Test?", MsgBoxStyle.YesNo) = MsgBoxResult.No Then Exit Sub
 
+        If ComboBoxCoverTestID2.Text = "0" Then
+            MsgBox("Nessun Cover Test selezionato.", MsgBoxStyle.Exclamation)
+            Exit Sub
+        End If
         EliminaCoverTest2()
         SaveOperazioni(TextBox1.Text & " " & TextBox2.Text & " - Cover Test da Vicino Eliminato.")
         MsgBox("Cover Test Eliminato.", MsgBoxStyle.Information)
