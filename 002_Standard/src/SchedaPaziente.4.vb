@@ -96,6 +96,7 @@ Partial Public Class SchedaPaziente
         Sql = "SELECT * FROM OC_Timbro WHERE ID=0"
         objCommand = New OleDbCommand(Sql, objConnection)
         objReader = objCommand.ExecuteReader()
+        Try
         objReader.Read()
 
         ' Columns 1, 3, 5 and 7 are print flags. Only the exact string "S" checks the box;
@@ -106,7 +107,7 @@ Partial Public Class SchedaPaziente
             CheckBoxStampaTimbro.Checked = False
         End If
 
-        TextBoxStampaTimbro.Text = objReader.Item(2)
+        TextBoxStampaTimbro.Text = objReader.Item(2).ToString
 
 
         If objReader.Item(3).ToString = "S" Then
@@ -115,7 +116,7 @@ Partial Public Class SchedaPaziente
             CheckBoxStampaTimbro2.Checked = False
         End If
 
-        TextBoxStampaTimbro2.Text = objReader.Item(4)
+        TextBoxStampaTimbro2.Text = objReader.Item(4).ToString
 
 
         If objReader.Item(5).ToString = "S" Then
@@ -124,7 +125,7 @@ Partial Public Class SchedaPaziente
             CheckBoxStampaTimbro3.Checked = False
         End If
 
-        TextBoxStampaTimbro3.Text = objReader.Item(6)
+        TextBoxStampaTimbro3.Text = objReader.Item(6).ToString
 
         If objReader.Item(7).ToString = "S" Then
             CheckBoxStampaTimbro4.Checked = True
@@ -132,11 +133,13 @@ Partial Public Class SchedaPaziente
             CheckBoxStampaTimbro4.Checked = False
         End If
 
-        TextBoxStampaTimbro4.Text = objReader.Item(8)
+        TextBoxStampaTimbro4.Text = objReader.Item(8).ToString
 
+        Finally
         objReader.Close()
 
         If objConnection.State = ConnectionState.Open Then objConnection.Close()
+        End Try
     End Sub
 
     ''' <summary>
@@ -285,81 +288,115 @@ Partial Public Class SchedaPaziente
                 ' saved for either eye appears for both boxes.
                 If CampoPreSelezionato = "Annesi_OD" Or CampoPreSelezionato = "Annesi_OS" Then
                     MenuAnnesi.Items.Add(DataGridViewPrecompilati.Item(2, g).Value.ToString)
-                    ' These handlers are added once for each matching row. A field with no saved
+                    ' Each handler is removed before it is added, so it is attached only once. A field with no saved
                     ' text never gets a click handler, so its box shows no menu.
+                    RemoveHandler TextBoxAnnesi_OD.MouseClick, AddressOf TextBoxAnnesi_OD_MouseDown
                     AddHandler TextBoxAnnesi_OD.MouseClick, AddressOf TextBoxAnnesi_OD_MouseDown
+                    RemoveHandler TextBoxAnnesi_OS.MouseClick, AddressOf TextBoxAnnesi_OS_MouseDown
                     AddHandler TextBoxAnnesi_OS.MouseClick, AddressOf TextBoxAnnesi_OS_MouseDown
                 ElseIf CampoPreSelezionato = "Congiuntiva_OD" Or CampoPreSelezionato = "Congiuntiva_OS" Then
                     MenuCongiuntiva.Items.Add(DataGridViewPrecompilati.Item(2, g).Value.ToString)
+                    RemoveHandler TextBoxCongiuntiva_OD.MouseClick, AddressOf TextBoxCongiuntiva_OD_MouseDown
                     AddHandler TextBoxCongiuntiva_OD.MouseClick, AddressOf TextBoxCongiuntiva_OD_MouseDown
+                    RemoveHandler TextBoxCongiuntiva_OS.MouseClick, AddressOf TextBoxCongiuntiva_OS_MouseDown
                     AddHandler TextBoxCongiuntiva_OS.MouseClick, AddressOf TextBoxCongiuntiva_OS_MouseDown
                 ElseIf CampoPreSelezionato = "Cornea_OD" Or CampoPreSelezionato = "Cornea_OS" Then
                     MenuCornea.Items.Add(DataGridViewPrecompilati.Item(2, g).Value.ToString)
+                    RemoveHandler TextBoxCornea_OD.MouseClick, AddressOf TextBoxCornea_OD_MouseDown
                     AddHandler TextBoxCornea_OD.MouseClick, AddressOf TextBoxCornea_OD_MouseDown
+                    RemoveHandler TextBoxCornea_OS.MouseClick, AddressOf TextBoxCornea_OS_MouseDown
                     AddHandler TextBoxCornea_OS.MouseClick, AddressOf TextBoxCornea_OS_MouseDown
                 ElseIf CampoPreSelezionato = "Camera_Anteriore_OD" Or CampoPreSelezionato = "Camera_Anteriore_OS" Then
                     MenuCameraAnteriore.Items.Add(DataGridViewPrecompilati.Item(2, g).Value.ToString)
+                    RemoveHandler TextBoxCamera_anteriore_OD.MouseClick, AddressOf TextBoxCamera_anteriore_OD_MouseDown
                     AddHandler TextBoxCamera_anteriore_OD.MouseClick, AddressOf TextBoxCamera_anteriore_OD_MouseDown
+                    RemoveHandler TextBoxCamera_anteriore_OS.MouseClick, AddressOf TextBoxCamera_anteriore_OS_MouseDown
                     AddHandler TextBoxCamera_anteriore_OS.MouseClick, AddressOf TextBoxCamera_anteriore_OS_MouseDown
                 ElseIf CampoPreSelezionato = "Iride_OD" Or CampoPreSelezionato = "Iride_OS" Then
                     MenuIride.Items.Add(DataGridViewPrecompilati.Item(2, g).Value.ToString)
+                    RemoveHandler TextBoxIride_OD.MouseClick, AddressOf TextBoxIride_OD_MouseDown
                     AddHandler TextBoxIride_OD.MouseClick, AddressOf TextBoxIride_OD_MouseDown
+                    RemoveHandler TextBoxIride_OS.MouseClick, AddressOf TextBoxIride_OS_MouseDown
                     AddHandler TextBoxIride_OS.MouseClick, AddressOf TextBoxIride_OS_MouseDown
                 ElseIf CampoPreSelezionato = "Pupilla_OD" Or CampoPreSelezionato = "Pupilla_OS" Then
                     MenuPupilla.Items.Add(DataGridViewPrecompilati.Item(2, g).Value.ToString)
+                    RemoveHandler TextBoxPupilla_OD.MouseClick, AddressOf TextBoxPupilla_OD_MouseDown
                     AddHandler TextBoxPupilla_OD.MouseClick, AddressOf TextBoxPupilla_OD_MouseDown
+                    RemoveHandler TextBoxPupilla_OS.MouseClick, AddressOf TextBoxPupilla_OS_MouseDown
                     AddHandler TextBoxPupilla_OS.MouseClick, AddressOf TextBoxPupilla_OS_MouseDown
                 ElseIf CampoPreSelezionato = "Cristallino_OD" Or CampoPreSelezionato = "Cristallino_OS" Then
                     MenuCristallino.Items.Add(DataGridViewPrecompilati.Item(2, g).Value.ToString)
+                    RemoveHandler TextBoxCristallino_OD.MouseClick, AddressOf TextBoxCristallino_OD_MouseDown
                     AddHandler TextBoxCristallino_OD.MouseClick, AddressOf TextBoxCristallino_OD_MouseDown
+                    RemoveHandler TextBoxCristallino_OS.MouseClick, AddressOf TextBoxCristallino_OS_MouseDown
                     AddHandler TextBoxCristallino_OS.MouseClick, AddressOf TextBoxCristallino_OS_MouseDown
                 ElseIf CampoPreSelezionato = "Fundus_OD" Or CampoPreSelezionato = "Fundus_OS" Then
                     MenuFundus.Items.Add(DataGridViewPrecompilati.Item(2, g).Value.ToString)
+                    RemoveHandler TextBoxFundus_OD.MouseClick, AddressOf TextBoxFundus_OD_MouseDown
                     AddHandler TextBoxFundus_OD.MouseClick, AddressOf TextBoxFundus_OD_MouseDown
+                    RemoveHandler TextBoxFundus_OS.MouseClick, AddressOf TextBoxFundus_OS_MouseDown
                     AddHandler TextBoxFundus_OS.MouseClick, AddressOf TextBoxFundus_OS_MouseDown
                 ElseIf CampoPreSelezionato = "Gonioscopia_OD" Or CampoPreSelezionato = "Gonioscopia_OS" Then
                     MenuGonioscopia.Items.Add(DataGridViewPrecompilati.Item(2, g).Value.ToString)
+                    RemoveHandler TextBoxGonioscopia_OD.MouseClick, AddressOf TextBoxGonioscopia_OD_MouseDown
                     AddHandler TextBoxGonioscopia_OD.MouseClick, AddressOf TextBoxGonioscopia_OD_MouseDown
+                    RemoveHandler TextBoxGonioscopia_OS.MouseClick, AddressOf TextBoxGonioscopia_OS_MouseDown
                     AddHandler TextBoxGonioscopia_OS.MouseClick, AddressOf TextBoxGonioscopia_OS_MouseDown
                 ElseIf CampoPreSelezionato = "Test_Hess_Lancaster_OD" Or CampoPreSelezionato = "Test_Hess_Lancaster_OS" Then
                     MenuTestHessLancaster.Items.Add(DataGridViewPrecompilati.Item(2, g).Value.ToString)
+                    RemoveHandler TextBoxTestHessLancaster_OD.MouseClick, AddressOf TextBoxTestHessLancaster_OD_MouseDown
                     AddHandler TextBoxTestHessLancaster_OD.MouseClick, AddressOf TextBoxTestHessLancaster_OD_MouseDown
+                    RemoveHandler TextBoxTestHessLancaster_OS.MouseClick, AddressOf TextBoxTestHessLancaster_OS_MouseDown
                     AddHandler TextBoxTestHessLancaster_OS.MouseClick, AddressOf TextBoxTestHessLancaster_OS_MouseDown
-                ElseIf CampoPreSelezionato = "OCT_OD" Or CampoPreSelezionato = "OCT_OS" Then
+                ElseIf String.Equals(CampoPreSelezionato, "OCT_OD", StringComparison.OrdinalIgnoreCase) Or String.Equals(CampoPreSelezionato, "OCT_OS", StringComparison.OrdinalIgnoreCase) Then
                     MenuOCT.Items.Add(DataGridViewPrecompilati.Item(2, g).Value.ToString)
+                    RemoveHandler TextBoxOCT_OD.MouseClick, AddressOf TextBoxOCT_OD_MouseDown
                     AddHandler TextBoxOCT_OD.MouseClick, AddressOf TextBoxOCT_OD_MouseDown
+                    RemoveHandler TextBoxOCT_OS.MouseClick, AddressOf TextBoxOCT_OS_MouseDown
                     AddHandler TextBoxOCT_OS.MouseClick, AddressOf TextBoxOCT_OS_MouseDown
                 ElseIf CampoPreSelezionato = "Campo_Visivo_OD" Or CampoPreSelezionato = "Campo_Visivo_OS" Then
                     MenuCampoVisivo.Items.Add(DataGridViewPrecompilati.Item(2, g).Value.ToString)
+                    RemoveHandler TextBoxCampoVisivo_OD.MouseClick, AddressOf TextBoxCampo_Visivo_OD_MouseDown
                     AddHandler TextBoxCampoVisivo_OD.MouseClick, AddressOf TextBoxCampo_Visivo_OD_MouseDown
+                    RemoveHandler TextBoxCampoVisivo_OS.MouseClick, AddressOf TextBoxCampo_Visivo_OS_MouseDown
                     AddHandler TextBoxCampoVisivo_OS.MouseClick, AddressOf TextBoxCampo_Visivo_OS_MouseDown
                 ElseIf CampoPreSelezionato = "Topografia_OD" Or CampoPreSelezionato = "Topografia_OS" Then
                     MenuTopografia.Items.Add(DataGridViewPrecompilati.Item(2, g).Value.ToString)
+                    RemoveHandler TextBoxTopografia_OD.MouseClick, AddressOf TextBoxTopografia_OD_MouseDown
                     AddHandler TextBoxTopografia_OD.MouseClick, AddressOf TextBoxTopografia_OD_MouseDown
+                    RemoveHandler TextBoxTopografia_OS.MouseClick, AddressOf TextBoxTopografia_OS_MouseDown
                     AddHandler TextBoxTopografia_OS.MouseClick, AddressOf TextBoxTopografia_OS_MouseDown
                 ElseIf CampoPreSelezionato = "Cover_Test_Lontano" Or CampoPreSelezionato = "Cover_Test_Vicino" Then
                     ' Both near and far cover-test entries go into one menu, which is shared by
                     ' both cover-test boxes.
                     MenuCoverTest.Items.Add(DataGridViewPrecompilati.Item(2, g).Value.ToString)
+                    RemoveHandler TextBoxCoverTest.MouseClick, AddressOf TextBoxCover_Test_MouseDown
                     AddHandler TextBoxCoverTest.MouseClick, AddressOf TextBoxCover_Test_MouseDown
+                    RemoveHandler TextBoxCoverTest2.MouseClick, AddressOf TextBoxCover_Test2_MouseDown
                     AddHandler TextBoxCoverTest2.MouseClick, AddressOf TextBoxCover_Test2_MouseDown
                 ElseIf CampoPreSelezionato = "Motilità_Oculo_Estrinseca" Then
                     MenuMotilitàOculoEstrinseca.Items.Add(DataGridViewPrecompilati.Item(2, g).Value.ToString)
+                    RemoveHandler TextBoxMotilitàOculoEstrinseca.MouseClick, AddressOf TextBoxMotilitàOculoEstrinseca_MouseDown
                     AddHandler TextBoxMotilitàOculoEstrinseca.MouseClick, AddressOf TextBoxMotilitàOculoEstrinseca_MouseDown
                 ElseIf CampoPreSelezionato = "Punto_Prossimo_Convergenza" Then
                     MenuPuntoProssimoConvergenza.Items.Add(DataGridViewPrecompilati.Item(2, g).Value.ToString)
+                    RemoveHandler TextBoxPuntoProssimoConvergenza.MouseClick, AddressOf TextBoxPuntoProssimoConvergenza_MouseDown
                     AddHandler TextBoxPuntoProssimoConvergenza.MouseClick, AddressOf TextBoxPuntoProssimoConvergenza_MouseDown
                 ElseIf CampoPreSelezionato = "Lang_II" Then
                     MenuLangII.Items.Add(DataGridViewPrecompilati.Item(2, g).Value.ToString)
+                    RemoveHandler TextBoxLangII.MouseClick, AddressOf TextBoxLang_II_MouseDown
                     AddHandler TextBoxLangII.MouseClick, AddressOf TextBoxLang_II_MouseDown
                 ElseIf CampoPreSelezionato = "Test_Ishihara" Then
                     MenuTestIshihara.Items.Add(DataGridViewPrecompilati.Item(2, g).Value.ToString)
+                    RemoveHandler TextBoxTestIshihara.MouseClick, AddressOf TextBoxTest_Ishihara_MouseDown
                     AddHandler TextBoxTestIshihara.MouseClick, AddressOf TextBoxTest_Ishihara_MouseDown
                 ElseIf CampoPreSelezionato = "Conclusioni" Then
                     MenuConclusioni.Items.Add(DataGridViewPrecompilati.Item(2, g).Value.ToString)
+                    RemoveHandler TextBoxConclusioni.MouseClick, AddressOf TextBoxConclusioni_MouseDown
                     AddHandler TextBoxConclusioni.MouseClick, AddressOf TextBoxConclusioni_MouseDown
                 ElseIf CampoPreSelezionato = "Prescrizioni" Then
                     MenuPrescrizioni.Items.Add(DataGridViewPrecompilati.Item(2, g).Value.ToString)
+                    RemoveHandler TextBoxPrescrizione.MouseClick, AddressOf TextBoxPrescrizione_MouseDown
                     AddHandler TextBoxPrescrizione.MouseClick, AddressOf TextBoxPrescrizione_MouseDown
                 End If
             Next
@@ -506,7 +543,7 @@ Partial Public Class SchedaPaziente
 
             objReader1.Close()
 
-            ComboBoxCurvaTonometrica.SelectedIndex = ComboBoxCurvaTonometrica.SelectionStart
+            ComboBoxCurvaTonometrica.SelectedIndex = 0
 
         Else
             ' With no curves, the ID combo's text is set to "0", meaning no curve is selected.
