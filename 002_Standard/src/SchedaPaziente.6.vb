@@ -48,17 +48,16 @@ Partial Public Class SchedaPaziente
             myCommand = New OleDb.OleDbCommand(sSQL, objConnection)
             myCommand.Parameters.AddWithValue("?", ID)
             myReader = myCommand.ExecuteReader()
-            ' If no row matches this ID, Read returns False and Item throws. A DBNull column also
-            ' throws when converted for Text. In either case the Catch leaves all five fields
-            ' empty.
+            ' If no row matches this ID, Read returns False and Item throws, and the Catch leaves
+            ' all five fields empty. A DBNull column becomes empty text through ToString.
             myReader.Read()
             ' Columns are read by ordinal, so this depends on the column order of OC_Anamnesi,
             ' with ordinals 2 to 6 holding the five history fields.
-            TextBoxAnamnesi_Familiare.Text = myReader.Item(2)
-            TextBoxAnamnesi_Remota.Text = myReader.Item(3)
-            TextBoxAnamnesi_Prossima.Text = myReader.Item(4)
-            TextBoxAnamnesi_Allergie.Text = myReader.Item(5)
-            TextBoxAnamnesi_Farmaci.Text = myReader.Item(6)
+            TextBoxAnamnesi_Familiare.Text = myReader.Item(2).ToString
+            TextBoxAnamnesi_Remota.Text = myReader.Item(3).ToString
+            TextBoxAnamnesi_Prossima.Text = myReader.Item(4).ToString
+            TextBoxAnamnesi_Allergie.Text = myReader.Item(5).ToString
+            TextBoxAnamnesi_Farmaci.Text = myReader.Item(6).ToString
             myReader.Close()
         Catch ex As Exception
             TextBoxAnamnesi_Familiare.Text = ""
@@ -116,10 +115,10 @@ Partial Public Class SchedaPaziente
                 ComboBoxFarmacoCampoPrecompilato.Items.Add(objReader.Item(1).ToString)
             Next
             objReader.Close()
-            ComboBoxProntuario.SelectedIndex = ComboBoxProntuario.SelectionStart
-            ComboBoxFarmacoPatologia.SelectedIndex = ComboBoxFarmacoPatologia.SelectionStart
-            ComboBoxFarmacoInUso.SelectedIndex = ComboBoxFarmacoInUso.SelectionStart
-            ComboBoxFarmacoCampoPrecompilato.SelectedIndex = ComboBoxFarmacoCampoPrecompilato.SelectionStart
+            ComboBoxProntuario.SelectedIndex = 0
+            ComboBoxFarmacoPatologia.SelectedIndex = 0
+            ComboBoxFarmacoInUso.SelectedIndex = 0
+            ComboBoxFarmacoCampoPrecompilato.SelectedIndex = 0
         Else
             ComboBoxProntuario.Enabled = False
             ComboBoxFarmacoPatologia.Enabled = False
@@ -282,8 +281,8 @@ Partial Public Class SchedaPaziente
             If Not IsNumeric(k) Then Return "/10"
             ' Int is used only for the bounds test. An in-range value such as "7.5" is kept as
             ' typed, giving "7.5/10".
-            If Int(k) > 10 Then k = "10"
-            If Int(k) < 0 Then k = "0"
+            If Int(CStr(k).Replace(".", ",")) > 10 Then k = "10"
+            If Int(CStr(k).Replace(".", ",")) < 0 Then k = "0"
             Valore = k & "/10"
         End If
         Return Valore
