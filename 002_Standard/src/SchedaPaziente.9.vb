@@ -20,6 +20,7 @@ Partial Public Class SchedaPaziente
         Dim objCommand As New OleDbCommand(StringaSQLSpecifica, objConnection)
         objCommand.Parameters.AddWithValue("@ID", IDRefrazione)
         Dim objReader1 As OleDbDataReader = objCommand.ExecuteReader()
+        Try
         ' The return value of Read is not checked, so the code below expects the ID to match
         ' exactly one row.
         objReader1.Read() : ' si posiziona sulla prima riga
@@ -124,11 +125,13 @@ Partial Public Class SchedaPaziente
         ' The notes and DP come last, at 93 and 94, after the keratometry columns.
         TextBoxNote_Refrazione.Text = objReader1.Item(93)
         TextBoxRefDP.Text = objReader1.Item(94)
+        Finally
         objReader1.Close()
         ' The connection is closed on exit even if it was already open when the method was called.
         If objConnection.State = ConnectionState.Open Then
             objConnection.Close()
         End If
+        End Try
     End Sub
 
     Private Sub Button3_Click(sender As Object, e As EventArgs) Handles Button3.Click
