@@ -234,9 +234,10 @@ Public Class ScriviMail2
         If BackgroundWorker1.IsBusy <> True Then
             ' Start the asynchronous operation.
             BackgroundWorker1.RunWorkerAsync()
-            ' MsgBox is modal, so the form closes only after the user dismisses this notice.
+            ' MsgBox is modal, so the form is hidden only after the user dismisses this notice.
+            ' It is closed when the worker completes.
             MsgBox("Inoltro mail..." & Chr(13) & "Attendere il messaggio di completamento.", MsgBoxStyle.Information)
-            Me.Close()
+            Me.Hide()
         Else
             ' The BackgroundWorker is already running.
             MsgBox("Invio mail già in esecuzione...", MsgBoxStyle.Information)
@@ -251,10 +252,10 @@ Public Class ScriviMail2
                    "Impossibile procedere!", MsgBoxStyle.Exclamation)
         Else
             ConnessioneInternet()
-            ' The mail is sent only when a connection is reported and the returned flag value is
-            ' one of these four codes. Any other value falls to one of the two messages below,
-            ' which show the raw value to the user.
-            If Connessione = True And (StatoInternet = 81 Or StatoInternet = 18 Or StatoInternet = 82 Or StatoInternet = 86) Then
+            ' The mail is sent only when a connection is reported and the returned flags include
+            ' a modem, LAN or proxy connection. Any other value falls to one of the two messages
+            ' below, which show the raw value to the user.
+            If Connessione = True And (StatoInternet And &H7) <> 0 Then
                 invia_messaggio()
                 MsgBox("L'e-mail è stata inoltrata al server.", MsgBoxStyle.Information)
                 If objConnection.State = ConnectionState.Closed Then
@@ -282,7 +283,6 @@ Public Class ScriviMail2
                 If objConnection.State = ConnectionState.Open Then
                     objConnection.Close()
                 End If
-                Me.Close()
             ElseIf Connessione = True And StatoInternet <> 81 And StatoInternet <> 18 Then
                 MsgBox("Impossibile inoltrare l'e-mail al server." & Chr(13) & _
                 "Il computer è collegato ad una rete locale" & Chr(13) & _
@@ -355,8 +355,8 @@ Public Class ScriviMail2
         email.Body = TextBox3.Text
         'Allegato
         If TextBox7.Text <> "" Then
-            Dim objAllegato As New System.Net.Mail.Attachment(TextBox7.Text)
             If IO.File.Exists(TextBox7.Text) Then
+                Dim objAllegato As New System.Net.Mail.Attachment(TextBox7.Text)
                 email.Attachments.Add(objAllegato)
             Else
             End If
@@ -366,7 +366,12 @@ Public Class ScriviMail2
         Dim SMTP1 As New Net.Mail.SmtpClient(SMTP)
         ' Only the host is given, so the port and credentials are the SmtpClient defaults. Send
         ' blocks until the server answers, which is why it runs inside the worker.
-        SMTP1.Send(email)
+        Try
+            SMTP1.Send(email)
+        Finally
+            SMTP1.Dispose()
+            email.Dispose()
+        End Try
     End Sub
 
     Private Sub Button6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button6.Click
@@ -433,5 +438,14 @@ Public Class ScriviMail2
 
     Private Sub BackgroundWorker1_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker1.DoWork
         InvioAsync()
+    End Sub
+
+    Private Sub BackgroundWorker1_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
+        If e.Error IsNot Nothing Then
+            MsgBox("Impossibile inoltrare l'e-mail al server." & Chr(13) & e.Error.Message, MsgBoxStyle.Critical)
+        End If
+        If Not Me.IsDisposed Then
+            Me.Close()
+        End If
     End Sub
 End Class
