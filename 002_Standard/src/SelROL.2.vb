@@ -16,6 +16,7 @@ Public Class SelROL
     End Sub
 
     Private Sub carica()
+        Try
         If (objConnection.State = ConnectionState.Closed) Then
             objConnection.Open()
         End If
@@ -43,9 +44,13 @@ Public Class SelROL
             End If
             rd2.Close()
         End If
-        If (objConnection.State = ConnectionState.Open) Then
-            objConnection.Close()
-        End If
+        Catch ex As Exception
+            MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString() & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
+        Finally
+            If (objConnection.State = ConnectionState.Open) Then
+                objConnection.Close()
+            End If
+        End Try
     End Sub
 
     Private Sub SelROL_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Shown
@@ -62,7 +67,7 @@ Public Class SelROL
 
 
             ConnessioneInternet()
-            If Principale.TextBoxInternetCheck.Text = "1" And Connessione = True And (StatoInternet = 81 Or StatoInternet = 18 Or StatoInternet = 82 Or StatoInternet = 86) Then
+            If Principale.TextBoxInternetCheck.Text = "1" And Connessione = True Then
                 '81 connessione LAN sotto cuffia
                 '18 Connessione Internet su rete locale
                 '82 connessione LAN sotto cuffia
@@ -138,6 +143,12 @@ Public Class SelROL
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString() & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim sLogFile As String = System.Windows.Forms.Application.StartupPath & "\Error.log"
             File.AppendAllText(sLogFile, DateTime.Now.Day.ToString() & "/" & DateTime.Now.Month.ToString() & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & System.DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString() & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
+            If objConnection2.State = ConnectionState.Open Then
+                objConnection2.Close()
+            End If
+            If (objConnection.State = ConnectionState.Open) Then
+                objConnection.Close()
+            End If
             Exit Sub
         End Try
         '##############################################
