@@ -103,6 +103,7 @@ Public Class ServerRemoto
         ' fields are read-only and are filled only by Identifica or CaricaDati.
         If TextBox1.Text = "" Or TextBox2.Text = "" Or TextBox3.Text = "" Or TextBox4.Text = "" Or Principale.TextBoxInternetCheck.Text = "0" Then
             MsgBox("Impossibile attivare il servizio.", vbExclamation)
+            Exit Sub
         Else
             If Label11.Text = "ATTIVO" Then
                 Dim testo As String
@@ -110,6 +111,8 @@ Public Class ServerRemoto
                 If MsgBox(testo, vbYesNo) = vbYes Then
                     Modifica()
                     Aggiorna()
+                Else
+                    Exit Sub
                 End If
             Else
                 MsgBox("Il sistema si sta preparando all'attivazione." & vbCrLf & "Attendere il messaggio di attivazione avvenuta.")
@@ -455,6 +458,7 @@ Public Class ServerRemoto
         ' Unlike Button1, this path does not test the internet check.
         If TextBox1.Text = "" Or TextBox2.Text = "" Or TextBox3.Text = "" Or TextBox4.Text = "" Then
             MsgBox("Impossibile attivare il servizio.", vbExclamation)
+            Exit Sub
         Else
             If Label11.Text = "ATTIVO" Then
                 Dim testo As String
@@ -462,10 +466,13 @@ Public Class ServerRemoto
                 If MsgBox(testo, vbYesNo) = vbYes Then
                     Modifica()
                     Aggiorna()
+                Else
+                    Exit Sub
                 End If
             Else
                 ' An inactive service is not switched on here. Activation goes through Button1.
                 MsgBox("Il servizio non è attivo.", vbInformation)
+                Exit Sub
             End If
         End If
         ' DICHIARO, DICHIARO E IMPOSTO 
