@@ -114,10 +114,13 @@ Public Class ServerRemoto
       ' value in TextBoxInternetCheck passes this check but blocks Identifica.
       If TextBox1.Text = "" Or TextBox2.Text = "" Or TextBox3.Text = "" Or TextBox4.Text = "" Or Principale.TextBoxInternetCheck.Text = "0" Then
          MsgBox("Impossibile attivare il servizio.", MsgBoxStyle.Exclamation)
+         Exit Sub
       ElseIf Label11.Text = "ATTIVO" Then
          If MsgBox("Il servizio è già attivo. Modificare i parametri?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
             Modifica()
             Aggiorna()
+         Else
+            Exit Sub
          End If
       Else
          MsgBox("Il sistema si sta preparando all'attivazione." & vbCrLf & "Attendere il messaggio di attivazione avvenuta.")
@@ -128,7 +131,7 @@ Public Class ServerRemoto
       Dim objconn As New MySqlConnection("Data Source=" & Principale.TextBoxiIndirizzo.Text & ";Database=" & Principale.TextBoxiDatabase.Text & ";User=" & Principale.TextBoxiUser.Text & ";Password=" & Principale.TextBoxiPassword.Text & ";Connect Timeout=30;")
       If objconn.State = ConnectionState.Closed Then objconn.Open()
       Dim Memoria As String = Principale.TextBox6.Text
-      ' This log entry is written on every click, whichever branch ran above, and it uses the
+      ' This log entry is written only after Modifica or Attiva has run above, and it uses the
       ' Principale credentials that Aggiorna has just refreshed. Ora joins the date with unpadded
       ' parts: 14:07:03 is stored as "14:7:3".
       Dim str As Object = "INSERT INTO Operazioni (Data,Ora,Testo,Utente) VALUES ('" & Principale.DataMySql(Now.Date, "D") & "','" & Principale.DataMySql(Now.Date, "D") & " " & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "','ATTIVATO SISTEMA iNet',@Utente);"
@@ -432,18 +435,22 @@ Public Class ServerRemoto
 
    Private Sub Button4_Click(sender As Object, e As EventArgs) Handles Button4.Click
       ' Unlike Button1, this does not check TextBoxInternetCheck, and the log below is written
-      ' even when nothing was changed.
+      ' only when the parameters were changed.
       If TextBox1.Text = "" Or TextBox2.Text = "" Or TextBox3.Text = "" Or TextBox4.Text = "" Then
          MsgBox("Impossibile attivare il servizio.", MsgBoxStyle.Exclamation)
+         Exit Sub
       Else
 
          If Label11.Text = "ATTIVO" Then
             If MsgBox("Il servizio è già attivo. Modificare i parametri?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                Modifica()
                Aggiorna()
+            Else
+               Exit Sub
             End If
          Else
             MsgBox("Il servizio non è attivo.", MsgBoxStyle.Information)
+            Exit Sub
          End If
       End If
       'Scrittura nel LOG
