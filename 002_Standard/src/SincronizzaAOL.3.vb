@@ -19,6 +19,7 @@ Partial Public Class SincronizzaAOL
         Dim stringa As String = ""
         Dim gestiscepassword As Integer = 0
         Dim i, x As Integer
+        Dim esiste As Boolean = False
         i = 0
         x = 0
         'FORSE I TESTI SONO TROPPO LUNGHI SULLO SQL
@@ -32,8 +33,9 @@ Partial Public Class SincronizzaAOL
             strsql = "Select ID From " + NomeTabella + "OL" + IDRete
             Dim cmdOnLine As New MySqlCommand(strsql, objConnection2)
             ' This probe throws when the remote table is missing. Control then jumps to the Catch,
-            ' which creates the table. Any other failure in this Try also ends up there.
+            ' which creates the table. Later failures in this Try are passed on to the caller.
             Dim dWOnLine As MySqlDataReader = cmdOnLine.ExecuteReader
+            esiste = True
             'Chiudo la connessione con il Db On Line
             If objConnection2.State = ConnectionState.Open Then objConnection2.Close()
             'Leggo i campi presenti sulle tabelle:
@@ -105,6 +107,11 @@ Partial Public Class SincronizzaAOL
             If objConnection.State = ConnectionState.Open Then objConnection.Close()
             gestiscepassword = 0
         Catch ex As Exception
+            If esiste Then
+                If objConnection2.State = ConnectionState.Open Then objConnection2.Close()
+                If objConnection.State = ConnectionState.Open Then objConnection.Close()
+                Throw
+            End If
             gestiscepassword = 0
             ' Builds the remote table from the local columns, preceded by NomeLocale and IDLocale.
             If objConnection.State = ConnectionState.Closed Then objConnection.Open()
@@ -148,7 +155,7 @@ Partial Public Class SincronizzaAOL
         End Try
     End Sub
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
-        ' avvio is set before the checks, so it stays 1 even when the user cancels or no network
+        ' avvio is set before the checks and cleared again when the user cancels or no network
         ' is selected.
         If avvio = 1 Then Exit Sub
         avvio = 1
@@ -157,9 +164,11 @@ Partial Public Class SincronizzaAOL
                 Call sincronizza()
             Else
                 MsgBox("Operazione annullata.", vbOKOnly)
+                avvio = 0
             End If
         Else
             MsgBox("Nessuna Rete Selezionata.", vbExclamation)
+            avvio = 0
         End If
     End Sub
     ''' <summary>
@@ -248,6 +257,8 @@ Partial Public Class SincronizzaAOL
             strSql = "SELECT * FROM " + NomeTabella
             Dim objCmd2 = New OleDbCommand(strSql, objConnection)
             Dim objRReader2 As OleDbDataReader = objCmd2.ExecuteReader()
+            Dim errori As Integer = 0
+            Try
             For i As Integer = 0 To limit - 1
                 Dim conta As Integer
                 Dim Com As New MySqlCommand()
@@ -265,13 +276,16 @@ Partial Public Class SincronizzaAOL
                     If c1(ID).Replace("String", "Text").Replace("Int32", "Int").Replace("DateTime", "Date") = "Int" Then Rs = ""
                     If c1(ID).Replace("String", "Text").Replace("Int32", "Int").Replace("DateTime", "Date") = "Date" Then
                         Dim w4 As Date
-                        ' A null date cannot be converted to Date. The exception occurs outside
-                        ' the insert Try and ends the whole upload of this table.
-                        w4 = objRReader2(ID)
+                        ' A null date is sent as Null.
                         strinFind = strinFind + NomePar + ","
+                        If IsDBNull(objRReader2(ID)) Then
+                            Com.Parameters.AddWithValue(NomePar, DBNull.Value)
+                        Else
+                        w4 = objRReader2(ID)
                         ' Only the date part is sent, without zero padding. Month 3 and day 5
                         ' become "-3-5 00:00:00".
                         Com.Parameters.AddWithValue(NomePar, CStr(w4.Year) + "-" + CStr(w4.Month) + "-" + CStr(w4.Day) + " 00:00:00")
+                        End If
                     Else
                         If a1(ID) = "ID" Then
                             ' The local ID goes into IDLocale. Null lets MySQL assign the remote
@@ -307,18 +321,24 @@ Partial Public Class SincronizzaAOL
                 strinFind = strinFind.Replace(",)", ")")
                 If objConnection2.State = ConnectionState.Closed Then objConnection2.Open()
                 Temp = CStr(strInsert & strinFind)
-                ' A failing insert is ignored and the loop goes on with the next row, so that row
-                ' is not uploaded.
+                ' A failing insert is counted and the loop goes on with the next row. The count
+                ' is shown at the end.
                 Try
                     Com.CommandText = Temp
                     Com.Connection = objConnection2
                     Dim da2 As MySqlDataAdapter = Com.ExecuteScalar
                 Catch ex As Exception
+                    errori = errori + 1
                 End Try
                 'Chiudo la connessione a MySql
                 If objConnection2.State = ConnectionState.Open Then objConnection2.Close()
             Next
+            If errori > 0 Then MsgBox("Righe non sincronizzate nella tabella " + NomeTabella + ": " + CStr(errori), vbExclamation)
+            Finally
             objRReader2.Close()
+            If objConnection2.State = ConnectionState.Open Then objConnection2.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
+            End Try
         End If
         'Chiudo la connessione all Db  locale
         If objConnection.State = ConnectionState.Open Then objConnection.Close()
