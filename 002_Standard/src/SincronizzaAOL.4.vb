@@ -203,6 +203,7 @@ Partial Public Class SincronizzaAOL
                         ACapo = ""
                     End If
 
+                    Dim Prima As Integer = Stringa2.Length
                     If coltype2(ctr4).Replace("String", "Text").Replace("Int32", "Int").Replace("DateTime", "Date") = "Date" Then
 
                         Dim varDataTmp As DateTime
@@ -228,8 +229,8 @@ Partial Public Class SincronizzaAOL
                         For ControllerCli As Integer = 0 To Me.NUMEROCLI - 1 Step 1
                             If Me.IDCliente(ControllerCli, 1).ToString = rd3A.Item(ctr4).ToString Then
                                 ' The local client id is swapped for its online id and quoted per
-                                ' ACapo. If no entry among the first NUMEROCLI matches, no value
-                                ' is appended for this column.
+                                ' ACapo. If no entry among the first NUMEROCLI matches, the value
+                                ' is Null, as for a glasses or lens id.
                                 Stringa2 = Stringa2 & ACapo & Me.IDCliente(ControllerCli, 2).ToString.Replace("'", "''") & ACapo & ","
                                 Exit For
                             End If
@@ -269,8 +270,9 @@ Partial Public Class SincronizzaAOL
                         Stringa2 = Stringa2 & ParametroValore(Valori, rd3A.Item(ctr4).ToString) & ","
                     Else
                         ' Unquoted values go in as literal SQL, with any single quote doubled.
-                        Stringa2 = Stringa2 & rd3A.Item(ctr4).ToString.Replace("'", "''") & ","
+                        Stringa2 = Stringa2 & Convert.ToString(rd3A.Item(ctr4), System.Globalization.CultureInfo.InvariantCulture).Replace("'", "''") & ","
                     End If
+                    If Stringa2.Length = Prima Then Stringa2 = Stringa2 & "Null,"
 
                 Next
 
@@ -415,6 +417,7 @@ Partial Public Class SincronizzaAOL
             Dim sel3 As String = "SELECT * FROM " & NomeTabella
             Dim com3 As New OleDbCommand(sel3, objConnection)
             Dim rd3A As OleDbDataReader = com3.ExecuteReader
+            Try
 
             For ctr3 As Integer = 0 To ctr1 - 1 Step 1
 
@@ -471,6 +474,7 @@ Partial Public Class SincronizzaAOL
                 End If
 
                 Dim myArr2 As String = myArr & Stringa2         'Mette insieme l'inizio del comdo SQL + il Values
+                Dim Inserito As Boolean = False
                 Try
                     Dim cmdC As MySqlCommand = New MySqlCommand(myArr2, objConnection2)
                     cmdC.Parameters.AddWithValue("@NomeLocale", Me.NomeLocale)
@@ -478,6 +482,7 @@ Partial Public Class SincronizzaAOL
                         cmdC.Parameters.AddWithValue("@p" & ctrP.ToString, Valori(ctrP))
                     Next
                     Dim UDB As MySqlDataAdapter = cmdC.ExecuteScalar
+                    Inserito = True
                 Catch ex As Exception
 
                 End Try
@@ -493,14 +498,17 @@ Partial Public Class SincronizzaAOL
                 End If
 
                 ' The online id of the row just inserted is taken as the highest ID for this
-                ' store. If the insert failed, this returns the id of an earlier row for the same
-                ' store.
+                ' store. If the insert failed, the frame gets no online id (0).
                 sel2 = "Select MAX(ID) From " & NomeTabella & "OL" & IDRete & " WHERE Nomelocale=@NomeLocale"
                 com2 = New MySqlCommand(sel2, objConnection2)
                 com2.Parameters.AddWithValue("@NomeLocale", Me.NomeLocale)
                 rd3 = com2.ExecuteReader
                 rd3.Read()
-                Me.IDMontature(ctr3, 2) = rd3.Item(0)
+                If Inserito Then
+                    Me.IDMontature(ctr3, 2) = rd3.Item(0)
+                Else
+                    Me.IDMontature(ctr3, 2) = 0
+                End If
                 rd3.Close()
 
                 If objConnection2.State = ConnectionState.Open Then
@@ -509,7 +517,15 @@ Partial Public Class SincronizzaAOL
 
             Next
 
-            rd3A.Close()
+            Finally
+                rd3A.Close()
+                If objConnection2.State = ConnectionState.Open Then
+                    objConnection2.Close()
+                End If
+                If objConnection.State = ConnectionState.Open Then
+                    objConnection.Close()
+                End If
+            End Try
 
         End If
 
@@ -544,8 +560,8 @@ Partial Public Class SincronizzaAOL
         If Not BackgroundWorker3.IsBusy Then
             ConnessioneInternet()
             ' All three conditions are needed: the check box text must be "1", Connessione must be
-            ' true, and StatoInternet must be one of the four listed codes.
-            If Principale.TextBoxInternetCheck.Text = "1" And Connessione And (StatoInternet = 81 Or StatoInternet = 18 Or StatoInternet = 82 Or StatoInternet = 86) Then
+            ' true, and StatoInternet must have a modem, LAN or proxy flag.
+            If Principale.TextBoxInternetCheck.Text = "1" And Connessione And (StatoInternet And &H7) <> 0 Then
                 BackgroundWorker3.RunWorkerAsync()
             End If
         End If
@@ -564,7 +580,7 @@ Partial Public Class SincronizzaAOL
 
         If Not BackgroundWorker4.IsBusy Then
             ConnessioneInternet()
-            If Principale.TextBoxInternetCheck.Text = "1" And Connessione And (StatoInternet = 81 Or StatoInternet = 18 Or StatoInternet = 82 Or StatoInternet = 86) Then
+            If Principale.TextBoxInternetCheck.Text = "1" And Connessione And (StatoInternet And &H7) <> 0 Then
                 BackgroundWorker4.RunWorkerAsync()
             End If
         End If
@@ -582,7 +598,7 @@ Partial Public Class SincronizzaAOL
 
         If Not BackgroundWorker2.IsBusy Then
             ConnessioneInternet()
-            If Principale.TextBoxInternetCheck.Text = "1" And Connessione And (StatoInternet = 81 Or StatoInternet = 18 Or StatoInternet = 82 Or StatoInternet = 86) Then
+            If Principale.TextBoxInternetCheck.Text = "1" And Connessione And (StatoInternet And &H7) <> 0 Then
                 BackgroundWorker2.RunWorkerAsync()
             End If
         End If
