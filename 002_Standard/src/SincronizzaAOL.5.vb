@@ -156,11 +156,16 @@ Partial Public Class SincronizzaAOL
             End If
 
             If Numerocampi2(NumeroValori).Replace("String", "Text").Replace("Int32", "Int").Replace("DateTime", "Date") = "Date" Then
-                Dim data1 As Date
-                data1 = reader31.Item(NumeroValori)
                 ' The time is dropped and month and day are not padded, so month 3, day 7 give
-                ' "-3-7 00:00:00". A null date throws here because this copy has no fallback.
-                oValori = oValori & AggiungiValoreParametro(ValoriParametri, data1.Year & "-" & data1.Month & "-" & data1.Day & " 00:00:00") & ","
+                ' "-3-7 00:00:00". A value that does not convert to Date, such as a null, is sent
+                ' as the fixed fallback string instead.
+                Try
+                    Dim data1 As Date
+                    data1 = reader31.Item(NumeroValori)
+                    oValori = oValori & AggiungiValoreParametro(ValoriParametri, data1.Year & "-" & data1.Month & "-" & data1.Day & " 00:00:00") & ","
+                Catch ex As Exception
+                    oValori = oValori & AggiungiValoreParametro(ValoriParametri, "1900-01-01-00:00:00") & ","
+                End Try
             ElseIf Numerocampi1(NumeroValori) = "ID" Then
                 ' The local ID goes in as a literal, followed by Null for the remote ID slot read
                 ' back below.
@@ -187,6 +192,7 @@ Partial Public Class SincronizzaAOL
             commandREMOTO.Parameters.AddWithValue("@v" & NumeroParametro, ValoriParametri(NumeroParametro))
         Next
         dataadapter22 = commandREMOTO.ExecuteScalar
+        Dim IDNuovo As Long = commandREMOTO.LastInsertedId
 
         If objConnection2.State = ConnectionState.Open Then
             objConnection2.Close()
@@ -196,12 +202,11 @@ Partial Public Class SincronizzaAOL
         If objConnection2.State = ConnectionState.Closed Then
             objConnection2.Open()
         End If
-        ' MAX(ID) for this shop is taken as the row just inserted. This holds only if no other
-        ' insert for the same shop lands between the two statements. If the shop has no rows, the
-        ' null result cannot be stored in an Integer.
-        comando = "Select MAX(ID) From " & NomeTabella & "OL" & IDRete & " WHERE Nomelocale=@NomeLocale"
+        ' The row just inserted is read back by the ID the server returned for that insert.
+        comando = "Select ID From " & NomeTabella & "OL" & IDRete & " WHERE Nomelocale=@NomeLocale AND ID=@IDNuovo"
         Dim cmdSERVICE2 As New MySqlCommand(comando, objConnection2)
         cmdSERVICE2.Parameters.AddWithValue("@NomeLocale", NomeLocale)
+        cmdSERVICE2.Parameters.AddWithValue("@IDNuovo", IDNuovo)
         Dim ReaderSERVICE2 As MySqlDataReader
         ReaderSERVICE2 = cmdSERVICE2.ExecuteReader
         ReaderSERVICE2.Read()
@@ -394,8 +399,8 @@ Partial Public Class SincronizzaAOL
                 If objConnection2.State = ConnectionState.Closed Then
                     objConnection2.Open()
                 End If
-                ' A failed insert is ignored. The row is skipped and the loop goes on, still
-                ' copying that lens's details.
+                ' A failed insert is skipped, and so are the details of that lens.
+                Dim inserita As Boolean = False
                 Try
                     stringaSQLREMOTO = oInserimento & oValori
                     Dim commandREMOTO As New MySqlCommand(stringaSQLREMOTO, objConnection2)
@@ -404,6 +409,7 @@ Partial Public Class SincronizzaAOL
                         commandREMOTO.Parameters.AddWithValue("@v" & NumeroParametro, ValoriParametri(NumeroParametro))
                     Next
                     dataadapter22 = commandREMOTO.ExecuteScalar
+                    inserita = True
                 Catch ex As Exception
                 End Try
                 If objConnection2.State = ConnectionState.Open Then
@@ -411,10 +417,10 @@ Partial Public Class SincronizzaAOL
                 End If
 
                 ' Each lens row pulls its own detail rows, filtered by the local lens ID.
-                If NomeTabella = "LentiOcchialiDX" Then
+                If inserita And NomeTabella = "LentiOcchialiDX" Then
                     SINCRONOsincronizzaDettaglioLenteOnLine("DettaglioLenteDX", IDCorretto)
                 End If
-                If NomeTabella = "LentiOcchialiSX" Then
+                If inserita And NomeTabella = "LentiOcchialiSX" Then
                     SINCRONOsincronizzaDettaglioLenteOnLine("DettaglioLenteSX", IDCorretto)
                 End If
             Next
