@@ -161,6 +161,7 @@ Partial Public Class SincronizzaAOL
             Comando = "SELECT * FROM " & NomeTabella & " WHERE Cliente=" & IDC
             Comando2 = New OleDbCommand(Comando, objConnection)
             Reader2 = Comando2.ExecuteReader
+            Try
             For n2 = 0 To NumDocumenti - 1
 
                     Reader2.Read()
@@ -190,10 +191,13 @@ Partial Public Class SincronizzaAOL
                         ' are not zero-padded.
                         If TYPE(contacampi).Replace("String", "Text").Replace("Int32", "Int").Replace("DateTime", "Date") = "Date" Then
                             Dim daTA As Date
-                            daTA = Reader2.Item(contacampi)
-
                             stringadainserire = stringadainserire & "@v" & valori.Count & ","
-                            valori.Add(daTA.Year & "-" & daTA.Month & "-" & daTA.Day & " 00:00:00")
+                            If Convert.IsDBNull(Reader2.Item(contacampi)) Then
+                                valori.Add(DBNull.Value)
+                            Else
+                                daTA = Reader2.Item(contacampi)
+                                valori.Add(daTA.Year & "-" & daTA.Month & "-" & daTA.Day & " 00:00:00")
+                            End If
 
                         Else
 
@@ -214,15 +218,18 @@ Partial Public Class SincronizzaAOL
 
                                 ' The frame is copied first so that IDMontatureTemp(1, 2) holds
                                 ' its online ID before it is written into this row. If the copy
-                                ' throws, the value left from earlier stays in use.
+                                ' throws or copies no frame, Null is written instead.
+                                Dim montaturaOL As Object = DBNull.Value
                                 Try
+                                    Dim precedente As Object = IDMontatureTemp(1, 2)
                                     SINCRONOsincronizzaMontatureOnLine("Montature", IDC, IDOcchialiTemp(1, 1))
+                                    If Not Object.Equals(precedente, IDMontatureTemp(1, 2)) Then montaturaOL = (IDMontatureTemp(1, 2)).ToString
                                 Catch ex As Exception
 
                                 End Try
 
                                 stringadainserire = stringadainserire & "@v" & valori.Count & ","
-                                valori.Add((IDMontatureTemp(1, 2)).ToString)
+                                valori.Add(montaturaOL)
 
                             Else
 
@@ -257,7 +264,7 @@ Partial Public Class SincronizzaAOL
                         Next
                         dataadapter2 = objcommand2.ExecuteScalar
                     Catch ex As Exception
-
+                        Throw
                     End Try
 
                     If objConnection2.State = ConnectionState.Open Then
@@ -293,7 +300,15 @@ Partial Public Class SincronizzaAOL
 
             Next
 
-            Reader2.Close()
+            Finally
+                Reader2.Close()
+                If objConnection.State = ConnectionState.Open Then
+                    objConnection.Close()
+                End If
+                If objConnection2.State = ConnectionState.Open Then
+                    objConnection2.Close()
+                End If
+            End Try
 
         End If
 
@@ -519,7 +534,7 @@ Partial Public Class SincronizzaAOL
                     Next
                     dataadapter2 = objcommand2.ExecuteScalar
                 Catch ex As Exception
-
+                    Throw
                 End Try
 
                 If objConnection3.State = ConnectionState.Open Then
