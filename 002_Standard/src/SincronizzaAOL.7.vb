@@ -300,11 +300,15 @@ Partial Public Class SincronizzaAOL
                     ' "Date".
                     If TipoColonnaOL(Campi).Replace("String", "Text").Replace("Int32", "Int").Replace("DateTime", "Date") = "Date" Then
                         Dim dat As New Date
-                        dat = rstLoc2.Item(Campi)
                         CampiVal = CampiVal & "@v" & Campi & ","
-                        ' Only year, month and day are kept, unpadded, and the time is forced to
-                        ' midnight.
-                        ValoriCampi(Campi) = dat.Year & "-" & dat.Month & "-" & dat.Day & " 00:00:00"
+                        If rstLoc2.IsDBNull(Campi) Then
+                            ValoriCampi(Campi) = DBNull.Value
+                        Else
+                            dat = rstLoc2.Item(Campi)
+                            ' Only year, month and day are kept, unpadded, and the time is forced to
+                            ' midnight.
+                            ValoriCampi(Campi) = dat.Year & "-" & dat.Month & "-" & dat.Day & " 00:00:00"
+                        End If
                     ElseIf NomeColonnaOL(Campi) = "ID" Then
                         ' After the ID parameter a literal Null fills the next remote column. With
                         ' local columns ID, Occhiale, Colore the values read
