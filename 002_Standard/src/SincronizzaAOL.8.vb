@@ -213,11 +213,15 @@ Partial Public Class SincronizzaAOL
                     End If
 
                     ' Only the date part is stored; the time of day is dropped. A DBNull here
-                    ' cannot be converted to DateTime and throws.
+                    ' is passed on as NULL.
                     If Replace(Replace(Replace(TipiLocale(a), "String", "Text"), "Int32", "Int"), "DateTime", "Date") = "Date" Then
-                        dtTmp = rd3(a)
                         STRINSERISCI += "@p" & valori.Count & ","
-                        valori.Add(dtTmp.Date)
+                        If IsDBNull(rd3(a)) Then
+                            valori.Add(DBNull.Value)
+                        Else
+                            dtTmp = rd3(a)
+                            valori.Add(dtTmp.Date)
+                        End If
                     ElseIf nomiLocale(a) = "ID" Then
                         STRINSERISCI &= "@p" & valori.Count & ",Null,"
                         valori.Add(rd3(a))
@@ -444,28 +448,34 @@ Partial Public Class SincronizzaAOL
                     End If
 
                     If Replace(Replace(Replace(tipi2(a), "String", "Text"), "Int32", "Int"), "DateTime", "Date") = "Date" Then
-                        dtTmp = rd3(a)
                         STRINSERISCI += "@p" & valori.Count & ","
-                        valori.Add(dtTmp.Date)
+                        If IsDBNull(rd3(a)) Then
+                            valori.Add(DBNull.Value)
+                        Else
+                            dtTmp = rd3(a)
+                            valori.Add(dtTmp.Date)
+                        End If
                     ElseIf nomi2(a) = "ID" Then
                         STRINSERISCI &= "@p" & valori.Count & ",Null,"
                         valori.Add(rd3(a))
                     ElseIf nomi2(a) = "IDCliente" Or nomi2(a) = "IDCLIENTE" Or nomi2(a) = "Cliente" Then
+                        STRINSERISCI += "@p" & valori.Count & ","
+                        valori.Add(DBNull.Value)
                         For c As Integer = 0 To NUMEROCLI - 1
 
                             If IDCliente(c, 1).ToString = rd3(a).ToString Then
-                                STRINSERISCI += "@p" & valori.Count & ","
-                                valori.Add(IDCliente(c, 2))
+                                valori(valori.Count - 1) = IDCliente(c, 2)
                                 Exit For
 
                             End If
                         Next
                     ElseIf nomi2(a) = "Occhiale" Then
-                        For c As Integer = 0 To NUMEROMONT - 1
+                        STRINSERISCI += "@p" & valori.Count & ","
+                        valori.Add(DBNull.Value)
+                        For c As Integer = 0 To NUMEROOCCHILI - 1
 
                             If IDOcchiali(c, 1).ToString = rd3(a).ToString Then
-                                STRINSERISCI += "@p" & valori.Count & ","
-                                valori.Add(IDOcchiali(c, 2))
+                                valori(valori.Count - 1) = IDOcchiali(c, 2)
                                 Exit For
 
                             End If
@@ -488,6 +498,7 @@ Partial Public Class SincronizzaAOL
                 End If
 
                 strINSERT = ARRAYINSERISCI & STRINSERISCI
+                Dim inserita As Boolean = False
                 Try
 
                     Dim cmd As New MySqlCommand(strINSERT, objConnection2)
@@ -496,6 +507,7 @@ Partial Public Class SincronizzaAOL
                         cmd.Parameters.AddWithValue("@p" & p, valori(p))
                     Next
                     Dim da As MySqlDataAdapter = cmd.ExecuteScalar
+                    inserita = True
 
                 Catch ex As Exception
 
@@ -510,15 +522,18 @@ Partial Public Class SincronizzaAOL
 
                 ' The new central ID is read back as the shop's highest ID. This holds only while
                 ' no other insert for the same NomeLocale happens in between. If this row's insert
-                ' was discarded, the ID of the previous row is read instead, and with no rows at
-                ' all the NULL cannot be stored as Integer.
+                ' was discarded, no central ID is recorded for it.
                 strQuery = "Select MAX(ID) From " & NomeTabella & "OL" & IDRete & " WHERE Nomelocale=@NomeLocale"
                 objCmd2 = New MySqlCommand(strQuery, objConnection2)
                 objCmd2.Parameters.AddWithValue("@NomeLocale", NomeLocale)
                 Dim myReader2 As MySqlDataReader
                 myReader2 = objCmd2.ExecuteReader()
                 myReader2.Read()
-                IDLENTEDX(h, 2) = myReader2.Item(0)
+                If inserita Then
+                    IDLENTEDX(h, 2) = myReader2.Item(0)
+                Else
+                    IDLENTEDX(h, 2) = Nothing
+                End If
                 myReader2.Close()
 
                 If objConnection2.State = ConnectionState.Open Then
