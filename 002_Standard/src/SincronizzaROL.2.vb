@@ -53,10 +53,9 @@ Public Class SincronizzaROL
 
 
             ConnessioneInternet()
-            ' Upload runs only if TextBoxInternetCheck is "1", the call succeeds and StatoInternet
-            ' is exactly one of these four values; anything else is treated as offline.
-            If Principale.TextBoxInternetCheck.Text = "1" And Connessione = True And (StatoInternet = 81 Or _
-            StatoInternet = 18 Or StatoInternet = 82 Or StatoInternet = 86) Then
+            ' Upload runs only if TextBoxInternetCheck is "1" and the call reports a connection;
+            ' anything else is treated as offline.
+            If Principale.TextBoxInternetCheck.Text = "1" And Connessione = True Then
 
                 MsgBox("Sincronizzazione Avviata")
 
@@ -103,6 +102,7 @@ Public Class SincronizzaROL
         ' Holds at most 500001 codes, indices 0 to 500000.
         Dim array_(500000)
 
+        Try
         If objConnection.State = ConnectionState.Closed Then
             objConnection.Open()
         End If
@@ -146,7 +146,10 @@ Public Class SincronizzaROL
                 Dim command3 As OleDbCommand = New OleDbCommand(sql, objConnection)
                 command3.Parameters.AddWithValue("CODICE", array_(i))
                 Dim dbr3 As OleDbDataReader = command3.ExecuteReader
-                dbr3.Read()
+                If Not dbr3.Read() Then
+                    dbr3.Close()
+                    Continue For
+                End If
 
                 codice_barre = dbr3.Item(2).ToString 'codice barre
                 descrizione = dbr3.Item(4).ToString 'descrizione 
@@ -159,7 +162,7 @@ Public Class SincronizzaROL
                 Dim dbr4 As OleDbDataReader = command4.ExecuteReader
                 dbr4.Read()
                 ' Quantity is the sum over all rows of the code, e.g. rows of 3 and -1 give 2.
-                giacenza = dbr4.Item(0) 'qta
+                giacenza = If(IsDBNull(dbr4.Item(0)), 0, CInt(dbr4.Item(0))) 'qta
                 dbr4.Close()
 
                 ' Codes that sum to zero are skipped; negative totals are still uploaded.
@@ -187,6 +190,7 @@ Public Class SincronizzaROL
 
         End If
 
+        Finally
         If objConnection.State = ConnectionState.Open Then
             objConnection.Close()
         End If
@@ -194,6 +198,7 @@ Public Class SincronizzaROL
         If objConnection2.State = ConnectionState.Open Then
             objConnection2.Close()
         End If
+        End Try
 
     End Sub
 
@@ -202,6 +207,7 @@ Public Class SincronizzaROL
     ''' </summary>
     Private Sub BackgroundWorker1_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker1.DoWork
 
+        Try
         ' 1) Azzero la rendeta OnLine
         azzeraOnLine()
 
@@ -209,6 +215,9 @@ Public Class SincronizzaROL
         RiempiOnLine()
 
         MsgBox("Sincronizzazione Terminata.")
+        Catch ex As Exception
+            MsgBox("Sincronizzazione non riuscita: " & ex.Message, MsgBoxStyle.Critical)
+        End Try
 
     End Sub
 
