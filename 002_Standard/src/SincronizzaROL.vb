@@ -32,7 +32,7 @@ Public Class SincronizzaROL
     Private NomeLocale As String = Principale.TextBoxLocal.Text
     ''' <summary>
     ''' 0 means idle and 1 means a sync was requested. Button1_Click sets it, and it goes back to 0
-    ''' when the sync is refused or when BackgroundWorker1_DoWork reaches its end.
+    ''' when the sync is refused or when BackgroundWorker1_DoWork ends.
     ''' </summary>
     Private avvio As Integer = 0
     Private NewCodBar As String = ""
@@ -42,8 +42,7 @@ Public Class SincronizzaROL
     End Sub
 
     ''' <summary>
-    ''' The call writes its state flags into StatoInternet. The sync checks only for four exact
-    ''' values, not for single flags.
+    ''' The call writes its state flags into StatoInternet.
     ''' </summary>
     Private Declare Function InternetGetConnectedState Lib "wininet.dll" (ByRef Description As Integer, ByVal ReservedValue As Integer) As Boolean
     Private Sub SincronizzaROL_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
@@ -58,13 +57,24 @@ Public Class SincronizzaROL
     Private Function QuotaIdentificatore(ByVal nome As String) As String
         Return "`" & nome.Replace("`", "``") & "`"
     End Function
+    ''' <summary>
+    ''' Sets a progress bar from a worker on the form's thread. Once the form is closed the bars
+    ''' are left alone and the work goes on.
+    ''' </summary>
+    Private Sub Barra(ByVal azione As MethodInvoker)
+        Try
+            If Not Me.IsDisposed Then Me.Invoke(azione)
+        Catch ex As ObjectDisposedException
+        Catch ex As InvalidOperationException
+        End Try
+    End Sub
     Private Sub sincronizza()
         If BackgroundWorker1.IsBusy <> True Then
             'Start the asynchronous operation.
             ConnessioneInternet()
             ' Uses And, not AndAlso, so every operand is evaluated. ConnessioneInternet has
-            ' already run by this point, so StatoInternet is current.
-            If Principale.TextBoxInternetCheck.Text = "1" And Connessione = True And (StatoInternet = 81 Or StatoInternet = 18 Or StatoInternet = 82 Or StatoInternet = 86) Then
+            ' already run by this point, so Connessione is current.
+            If Principale.TextBoxInternetCheck.Text = "1" And Connessione = True Then
                 MsgBox("Sincronizzazione Avviata")
                 BackgroundWorker1.RunWorkerAsync()
             Else
@@ -155,7 +165,10 @@ Public Class SincronizzaROL
                 ' Only the first row of each code is read. Column 2 is taken as the barcode and
                 ' column 4 as the description, by position, so the column order of Table20 matters
                 ' here.
-                DR2OL.Read()
+                If Not DR2OL.Read() Then
+                    DR2OL.Close()
+                    Continue For
+                End If
                 NewCodBar = DR2OL(2).ToString()
                 Descrizione = DR2OL(4).ToString()
                 DR2OL.Close()
@@ -166,7 +179,7 @@ Public Class SincronizzaROL
                 ObjCmdN.Parameters.AddWithValue("CODICE", CodiceMerce(i))
                 Dim DRN As OleDbDataReader = ObjCmdN.ExecuteReader
                 DRN.Read()
-                PrezzoC = DRN(0)
+                PrezzoC = If(IsDBNull(DRN(0)), 0, DRN(0))
                 DRN.Close()
 
                 ' Codes whose total is zero are not sent, so the remote table lists only codes
@@ -203,23 +216,30 @@ Public Class SincronizzaROL
     ''' </summary>
     Private Sub BackgroundWorker1_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker1.DoWork
 
-        azzeraOnLine()
-        RiempiOnLine()
+        Try
+            azzeraOnLine()
+            RiempiOnLine()
 
 
-        ' Must run before AzzeraTabellaOnLine, because the DELETE there needs the remote table to
-        ' exist.
-        ProvaCreaAOL("Table20")
-        AzzeraTabellaOnLine("Table20")
+            ' Must run before AzzeraTabellaOnLine, because the DELETE there needs the remote table to
+            ' exist.
+            ProvaCreaAOL("Table20")
+            AzzeraTabellaOnLine("Table20")
 
 
-        sincronizzaTabellaOnLine("Table20")
+            sincronizzaTabellaOnLine("Table20")
 
-        ' Only creates or extends the CaricoPerRemoto remote table. No rows are copied to it.
-        CreaCaricoPerRemoto("CaricoPerRemoto")
-
-        ' This runs on the worker thread.
-        avvio = 0
+            ' Only creates or extends the CaricoPerRemoto remote table. No rows are copied to it.
+            CreaCaricoPerRemoto("CaricoPerRemoto")
+        Catch ex As Exception
+            MsgBox("Sincronizzazione non riuscita: " & ex.Message, MsgBoxStyle.Critical)
+            Exit Sub
+        Finally
+            ' This runs on the worker thread.
+            avvio = 0
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
+            If objConnection2.State = ConnectionState.Open Then objConnection2.Close()
+        End Try
         MsgBox("Sincronizzazione Terminata.")
 
     End Sub
@@ -240,7 +260,7 @@ Public Class SincronizzaROL
         NumMerce = DR(0)
         DR.Close()
         If NumMerce > 0 Then
-            ProgressBar3.Maximum = NumMerce
+            Barra(Sub() ProgressBar3.Maximum = NumMerce)
             Dim InsertTable As Object
             Dim NomiCampiCampoOL(), TipoCampiCampoOL() As String
             Dim NomiCampiCampo(), TipoCampiCampo() As String
@@ -326,7 +346,8 @@ Public Class SincronizzaROL
             'Dato il numero di montature passate dal controllo nella tabella del database faccio un ciclo
             For ProgressBarValue = 0 To NumMerce - 1
                 ' Maximum is NumMerce, so setting i+1 fills the bar on the last row.
-                ProgressBar3.Value = ProgressBarValue + 1
+                Dim valoreBarra As Integer = ProgressBarValue + 1
+                Barra(Sub() ProgressBar3.Value = valoreBarra)
 
                 DR1.Read()
 
@@ -420,7 +441,7 @@ Public Class SincronizzaROL
         Dim sqlAdapter1 As MySqlClient.MySqlDataAdapter = sqlCommand1.ExecuteScalar
         ' This is the only progress shown for the "Reset Tabelle" step. The bar goes straight to
         ' full.
-        ProgressBar2.Value = ProgressBar2.Maximum
+        Barra(Sub() ProgressBar2.Value = ProgressBar2.Maximum)
         If objConnection2.State = ConnectionState.Open Then
             objConnection2.Close()
         End If
@@ -622,7 +643,7 @@ Public Class SincronizzaROL
             For Each DatacumnT As DataColumn In tableLoc.Columns
                 CurrentColumnsL = CurrentColumnsL + 1
             Next
-            ProgressBar1.Maximum = CurrentColumnsL
+            Barra(Sub() ProgressBar1.Maximum = CurrentColumnsL)
             '********************************
             ReDim CampiTab(CurrentColumnsL)
             ReDim CampiTabT(CurrentColumnsL)
@@ -640,7 +661,7 @@ Public Class SincronizzaROL
             Dim creaTabella As Object = "create table " & QuotaIdentificatore(NomeTabella & "OL" & IDRete) & " (NomeLocale Text(255),"
             ' Maximum equals the column count, so one step per column ends exactly at full.
             For i = 0 To CurrentColumnsL - 1
-                ProgressBar1.Value += 1
+                Barra(Sub() ProgressBar1.Value += 1)
                 'tipicampi define quanto lungo
                 myValueL = ""
                 ' An ID column becomes the auto-increment primary key. The copy methods rely on
@@ -674,7 +695,7 @@ Public Class SincronizzaROL
 
         ' Reached only after the Catch branch; both Exit Sub statements in the Try leave before
         ' this line.
-        ProgressBar1.Value = ProgressBar1.Maximum
+        Barra(Sub() ProgressBar1.Value = ProgressBar1.Maximum)
     End Sub
 
     ''' <summary>
@@ -694,16 +715,16 @@ Public Class SincronizzaROL
         End If
     End Sub
     ''' <summary>
-    ''' Pushes the rows of one barcode in the background. When the worker is busy or the connection
-    ''' check fails, it does nothing and shows no message. NewCodBar is set even when nothing
-    ''' starts.
+    ''' Pushes the rows of one barcode in the background. When either worker is busy or the
+    ''' connection check fails, it does nothing and shows no message. NewCodBar is set only when
+    ''' the push starts.
     ''' </summary>
     Public Sub SincronizzaOL(CodBar As String)
-        NewCodBar = CodBar
-        If BackgroundWorker2.IsBusy <> True Then
+        If BackgroundWorker2.IsBusy <> True And BackgroundWorker1.IsBusy <> True Then
             'Start the asynchronous operation.
             ConnessioneInternet()
-            If Principale.TextBoxInternetCheck.Text = "1" And Connessione = True And (StatoInternet = 81 Or StatoInternet = 18 Or StatoInternet = 82 Or StatoInternet = 86) Then
+            If Principale.TextBoxInternetCheck.Text = "1" And Connessione = True Then
+                NewCodBar = CodBar
                 BackgroundWorker2.RunWorkerAsync()
             End If
         End If
@@ -758,7 +779,7 @@ Public Class SincronizzaROL
         NumMerce = DR(0)
         DR.Close()
         If NumMerce > 0 Then
-            ProgressBar3.Maximum = NumMerce
+            Barra(Sub() ProgressBar3.Maximum = NumMerce)
             Dim InsertTable As Object
             Dim NomiCampiCampoOL(), TipoCampiCampoOL() As String
             Dim NomiCampiCampo(), TipoCampiCampo() As String
@@ -840,7 +861,8 @@ Public Class SincronizzaROL
 
             'Dato il numero di montature passate dal controllo nella tabella del database faccio un ciclo
             For ProgressBarValue = 0 To NumMerce - 1
-                ProgressBar3.Value = ProgressBarValue + 1
+                Dim valoreBarra As Integer = ProgressBarValue + 1
+                Barra(Sub() ProgressBar3.Value = valoreBarra)
 
                 DR1.Read()
 
@@ -970,7 +992,12 @@ Public Class SincronizzaROL
                 objConnection2.Close()
             End If
             ' With no NomeLocale column, equal column counts mean no column is missing.
-            If AvanzamentoOL = IDOk Then Exit Sub
+            If AvanzamentoOL = IDOk Then
+                If objConnection.State = ConnectionState.Open Then
+                    objConnection.Close()
+                End If
+                Exit Sub
+            End If
             For i = 0 To indCampiAOLT - 1
                 ' Without the NomeLocale offset, local index i matches remote index i, so columns
                 ' from AvanzamentoTot onward are added.
@@ -1023,7 +1050,7 @@ Public Class SincronizzaROL
             For Each DatacumnT As DataColumn In tableLoc.Columns
                 CurrentColumnsL = CurrentColumnsL + 1
             Next
-            ProgressBar4.Maximum = CurrentColumnsL
+            Barra(Sub() ProgressBar4.Maximum = CurrentColumnsL)
             ReDim CampiTab(CurrentColumnsL)
             ReDim CampiTabT(CurrentColumnsL)
             tableLoc.Load(drTableL)
@@ -1039,7 +1066,7 @@ Public Class SincronizzaROL
             ' Unlike Table20, this table is created without a leading NomeLocale column.
             Dim creaTabella As Object = "create table " & QuotaIdentificatore(NomeTabella & "OL" & IDRete) & " ("
             For i = 0 To CurrentColumnsL - 1
-                ProgressBar4.Value += 1
+                Barra(Sub() ProgressBar4.Value += 1)
                 myValueL = ""
                 If CampiTab(i) = "ID" Then
                     myValueL = " Primary Key AUTO_INCREMENT"
@@ -1063,6 +1090,6 @@ Public Class SincronizzaROL
 
         End Try
 
-        ProgressBar1.Value = ProgressBar1.Maximum
+        Barra(Sub() ProgressBar1.Value = ProgressBar1.Maximum)
     End Sub
 End Class
