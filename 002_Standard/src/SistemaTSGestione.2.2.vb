@@ -130,23 +130,28 @@ Partial Public Class SistemaTSGestione
             If objConnection.State = ConnectionState.Closed Then objConnection.Open()
             comando = New OleDb.OleDbCommand("SELECT * FROM SistemaTSEsito WHERE Protocollo=?", objConnection)
             comando.Parameters.AddWithValue("?", CStr(DataGridView1.Item(10, DataGridView1.CurrentRow.Index).Value))
-            lettore = comando.ExecuteReader
-            lettore.Read()
-            TextBox28.Text = lettore.Item(1) '-DataInvio
-            TextBox30.Text = lettore.Item(2) '-DataScarto
-            TextBox31.Text = lettore.Item(3) '-CodScarto
-            TextBox29.Text = lettore.Item(4) '-DescErrore
-            ' When column 7 has a value, columns 7 and 8 give the code and description. Otherwise
-            ' the code comes from column 5 and the description is left empty.
-            If lettore.Item(7).ToString <> "" Then
-                TextBox32.Text = lettore.Item(7) '-CodErrore
-                TextBox33.Text = lettore.Item(8) '-DescErrore
-            Else
-                TextBox32.Text = lettore.Item(5) '-CodErrore
-                TextBox33.Text = ""
-            End If
-            lettore.Close()
-            EsplicitaErrore()
+            Try
+                lettore = comando.ExecuteReader
+                lettore.Read()
+                TextBox28.Text = lettore.Item(1) '-DataInvio
+                TextBox30.Text = lettore.Item(2) '-DataScarto
+                TextBox31.Text = lettore.Item(3) '-CodScarto
+                TextBox29.Text = lettore.Item(4) '-DescErrore
+                ' When column 7 has a value, columns 7 and 8 give the code and description. Otherwise
+                ' the code comes from column 5 and the description is left empty.
+                If lettore.Item(7).ToString <> "" Then
+                    TextBox32.Text = lettore.Item(7) '-CodErrore
+                    TextBox33.Text = lettore.Item(8) '-DescErrore
+                Else
+                    TextBox32.Text = lettore.Item(5) '-CodErrore
+                    TextBox33.Text = ""
+                End If
+                lettore.Close()
+                EsplicitaErrore()
+            Catch ex As Exception
+            Finally
+                lettore.Close()
+            End Try
             If objConnection.State = ConnectionState.Open Then objConnection.Close()
         End If
         ' From here on, date and prepayment edits set the change flags.
