@@ -65,7 +65,7 @@ Partial Public Class SistemaTSGestione
                         DataGridView2.Item(4, DataGridView2.RowCount - 1).Value = results1.Item(14)
                         DataGridView2.Item(5, DataGridView2.RowCount - 1).Value = results1.Item(2)
                     Next
-                    results.Close()
+                    results1.Close()
                 End If
                 If objConnection.State = ConnectionState.Open Then objConnection.Close()
             Case "Fattura"
@@ -123,8 +123,7 @@ Partial Public Class SistemaTSGestione
                             strSql = "SELECT ID FROM Merce WHERE CODINT='" & results1.Item(8).ToString.Replace("'", "''") & "'"
                             Dim cmd As New OleDbCommand(strSql, objConnection)
                             Dim qst As OleDbDataReader = cmd.ExecuteReader
-                            qst.Read()
-                            DataGridView2.Item(5, DataGridView2.RowCount - 1).Value = qst.Item(0)
+                            If qst.Read() Then DataGridView2.Item(5, DataGridView2.RowCount - 1).Value = qst.Item(0) Else DataGridView2.Item(5, DataGridView2.RowCount - 1).Value = "0"
                             qst.Close()
                         Else
                             ' A line with an empty code gets item id "0" instead of querying
@@ -133,7 +132,7 @@ Partial Public Class SistemaTSGestione
                         End If
 
                     Next
-                    results.Close()
+                    results1.Close()
                 End If
                 If objConnection.State = ConnectionState.Open Then objConnection.Close()
             Case "Ricevuta Fiscale"
@@ -185,8 +184,7 @@ Partial Public Class SistemaTSGestione
                                 strSql = "SELECT ID FROM Merce WHERE CODINT='" & results1.Item(8).ToString.Replace("'", "''") & "'"
                                 Dim cmd As New OleDbCommand(strSql, objConnection)
                                 Dim qst As OleDbDataReader = cmd.ExecuteReader
-                                qst.Read()
-                                DataGridView2.Item(5, DataGridView2.RowCount - 1).Value = qst.Item(0)
+                                If qst.Read() Then DataGridView2.Item(5, DataGridView2.RowCount - 1).Value = qst.Item(0) Else DataGridView2.Item(5, DataGridView2.RowCount - 1).Value = "0"
                                 qst.Close()
                             Catch ex As Exception
                                 DataGridView2.Item(5, DataGridView2.RowCount - 1).Value = "0"
@@ -197,7 +195,7 @@ Partial Public Class SistemaTSGestione
 
 
                     Next
-                    results.Close()
+                    results1.Close()
                 End If
                 If objConnection.State = ConnectionState.Open Then objConnection.Close()
             Case "Fattura Elettronica"
@@ -251,7 +249,7 @@ Partial Public Class SistemaTSGestione
                         If DataGridView2.Item(1, DataGridView2.RowCount - 1).Value.ToString.Contains(" (PI)") Then DataGridView2.Item(4, DataGridView2.RowCount - 1).Value = "PI"
                         If DataGridView2.Item(1, DataGridView2.RowCount - 1).Value.ToString.Contains(" (IC)") Then DataGridView2.Item(4, DataGridView2.RowCount - 1).Value = "IC"
                     Next
-                    results.Close()
+                    results1.Close()
                 End If
                 If objConnection.State = ConnectionState.Open Then objConnection.Close()
         End Select
