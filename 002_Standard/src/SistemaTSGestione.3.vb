@@ -166,11 +166,9 @@ Partial Public Class SistemaTSGestione
     'SALVA NUMERO SCONTRINO
     Private Sub Button3_Click(sender As System.Object, e As System.EventArgs) Handles Button3.Click
         If TextBox6.Text = "" Then Exit Sub
-        If TextBox2.Text = "scontrino" Then
-            If MsgBox("Salvare il Numero Scontrino " & TextBox23.Text & " nel documento " & TextBox2.Text & " (" & TextBox3.Text & ")?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
-                SalvaNumeroScontrino()
-                RiempiLista()
-            End If
+        If MsgBox("Salvare il Numero Scontrino " & TextBox23.Text & " nel documento " & TextBox2.Text & " (" & TextBox3.Text & ")?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
+            SalvaNumeroScontrino()
+            RiempiLista()
         End If
     End Sub
 
