@@ -159,9 +159,10 @@ Partial Public Class SistemaTSGestione
             If OSVersion > 5 Then
                 RecuperaDettaglioErrore(sProtocollo)
             Else
-                ' No error report is fetched on this path, and DesER keeps whatever value it held
-                ' before.
+                ' No error report is fetched on this path, so DesER is cleared
+                ' here.
                 CodER = "XP non supportato"
+                DesER = ""
             End If
 
             ' CodER is empty here when the CSV had no rows for CodFiscP. In VB a Nothing string
@@ -213,17 +214,20 @@ Partial Public Class SistemaTSGestione
         Catch ex As Exception
             MsgBox(ex.Message.ToString, MsgBoxStyle.Critical)
             Return 0
+        Finally
+            port.Abort()
         End Try
 
     End Function
 
     Private Sub RecuperaDettaglioErrore(ByVal nroProtocollo As String)
         Dim strEndPointDettaglioErrori As String
+        Dim ws As WsDettaglioErrori.DettaglioErrori730Client = Nothing
         Try
 
             strEndPointDettaglioErrori = Principale.EndPointDettaglioErrori
 
-            Dim ws As New WsDettaglioErrori.DettaglioErrori730Client("DettaglioErrori730Port", strEndPointDettaglioErrori)
+            ws = New WsDettaglioErrori.DettaglioErrori730Client("DettaglioErrori730Port", strEndPointDettaglioErrori)
             ' The same credentials and PIN handling as the upload are used, since this call
             ' queries the same account's protocol.
             ws.Endpoint.Behaviors.Add(New ClasseBasicAut.BasicAuthenticationBehavior(UsernameP, PasswordP))
@@ -268,10 +272,10 @@ Partial Public Class SistemaTSGestione
                 CodER = ""
                 DesER = ""
 
+                ' FreeFile gives the next unused file number for the legacy VB file functions
+                ' used below.
+                Dim NumFileInput As Integer = FreeFile()
                 Try
-                    ' FreeFile gives the next unused file number for the legacy VB file functions
-                    ' used below.
-                    Dim NumFileInput As Integer = FreeFile()
                     Dim LineTot As String
                     Dim Campi() As String
 
@@ -286,7 +290,7 @@ Partial Public Class SistemaTSGestione
                         ' are read as error code and description. A matching line with fewer than
                         ' 11 fields throws, and the catch below then stores the exception text.
                         Campi = LineTot.Split(";")
-                        If CodER <> "" Then
+                        If CodER <> "" AndAlso Campi(0) = CodFiscP Then
                             CodER = CodER & " - "
                             DesER = DesER & vbNewLine & vbNewLine
                         End If
@@ -299,6 +303,7 @@ Partial Public Class SistemaTSGestione
                     FileClose(NumFileInput)
 
                 Catch ey As Exception
+                    FileClose(NumFileInput)
 
                     ' The error text is kept in CodER/DesER so the caller still records an outcome
                     ' row.
@@ -364,8 +369,12 @@ Partial Public Class SistemaTSGestione
             MessageBox.Show(msgDialog.ToString, "Messaggio di errore", MessageBoxButtons.OK, MessageBoxIcon.Error)
 
         Catch ey As Exception
+            CodER = ey.ToString
+            DesER = ey.Message.ToString
             'ERRORE GENERICO
             MessageBox.Show(ey.Message, "Messaggio di errore", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        Finally
+            If ws IsNot Nothing Then ws.Abort()
         End Try
 
     End Sub
@@ -566,7 +575,7 @@ Partial Public Class SistemaTSGestione
 
             objRead.Close()
 
-            sql = "SELECT CampoA1 FROM Table01 WHERE CampoA8=? And CampoA7<>''"
+            sql = "SELECT CampoA7 FROM Table01 WHERE CampoA8=? And CampoA7<>''"
 
             Dim objComm2 As New OleDbCommand(sql, objConnection)
             objComm2.Parameters.AddWithValue("?", NumScontrino)
