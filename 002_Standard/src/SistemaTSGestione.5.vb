@@ -86,14 +86,13 @@ Partial Public Class SistemaTSGestione
             Me.Cursor = Cursors.WaitCursor
 
             'Seleziona percorso per la creazione del file
-            FolderBrowserDialog1.ShowDialog()
-            ' An empty path means no folder was chosen, so no file is written and nothing is
-            ' marked.
-            If FolderBrowserDialog1.SelectedPath <> "" Then
+            ' A cancelled dialog or an empty path means no folder was chosen, so no file is written
+            ' and nothing is marked.
+            If FolderBrowserDialog1.ShowDialog() = DialogResult.OK AndAlso FolderBrowserDialog1.SelectedPath <> "" Then
                 ' The name is tessera_operation_receipt_till_date.xml. The date is the first ten
                 ' characters of the culture-formatted value with "/" turned into "-", so it
                 ' assumes the date part is exactly ten characters long.
-                File.AppendAllText(FolderBrowserDialog1.SelectedPath & "\" & TextBox20.Text & "_" & Operazione & "_" & TextBox23.Text & "_" & TextBox21.Text & "_" & DateTimePicker1.Value.ToString.Substring(0, 10).Replace("/", "-") & ".xml", TestoXML)
+                File.WriteAllText(FolderBrowserDialog1.SelectedPath & "\" & TextBox20.Text & "_" & Operazione & "_" & TextBox23.Text & "_" & TextBox21.Text & "_" & DateTimePicker1.Value.ToString.Substring(0, 10).Replace("/", "-") & ".xml", TestoXML)
 
                 If objConnection.State = ConnectionState.Closed Then
                     objConnection.Open()
@@ -146,8 +145,9 @@ Partial Public Class SistemaTSGestione
             Dim cm1 As OleDbCommand = New OleDbCommand(comandofatt, Me.objConnection)
             cm1.Parameters.AddWithValue("Fattura", TextBox6.Text)
             Dim dataAdapt1 As OleDbDataReader = cm1.ExecuteReader
-            dataAdapt1.Read()
-            TextBox11.Text = dataAdapt1(0)
+            If dataAdapt1.Read() Then
+                TextBox11.Text = dataAdapt1(0)
+            End If
             dataAdapt1.Close()
             If objConnection.State = ConnectionState.Closed Then
                 objConnection.Open()
@@ -161,8 +161,9 @@ Partial Public Class SistemaTSGestione
             Dim cm1 As OleDbCommand = New OleDbCommand(comandofatt, Me.objConnection)
             cm1.Parameters.AddWithValue("Fattura", TextBox6.Text)
             Dim dataAdapt1 As OleDbDataReader = cm1.ExecuteReader
-            dataAdapt1.Read()
-            TextBox11.Text = dataAdapt1(0)
+            If dataAdapt1.Read() Then
+                TextBox11.Text = dataAdapt1(0)
+            End If
             dataAdapt1.Close()
             If objConnection.State = ConnectionState.Closed Then
                 objConnection.Open()
