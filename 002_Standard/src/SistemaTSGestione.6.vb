@@ -23,8 +23,7 @@ Partial Public Class SistemaTSGestione
         Dim CIP As String = ""
 
         Controllo = True
-        FolderBrowserDialog1.ShowDialog()
-        If Not Directory.Exists(FolderBrowserDialog1.SelectedPath) Then
+        If FolderBrowserDialog1.ShowDialog() <> DialogResult.OK OrElse Not Directory.Exists(FolderBrowserDialog1.SelectedPath) Then
 
             Exit Sub
 
@@ -152,6 +151,8 @@ Partial Public Class SistemaTSGestione
         Quere = "SELECT Count(*) FROM ContenutoFattura WHERE Fattura=" & IDdocumento
 
         CmdSQLFattura = New OleDb.OleDbCommand(Quere, objConnection)
+        Dim SQLrecordProduct As OleDb.OleDbDataReader = Nothing
+        Try
         SQLrecordFattura = CmdSQLFattura.ExecuteReader()
 
         SQLrecordFattura.Read()
@@ -163,11 +164,11 @@ Partial Public Class SistemaTSGestione
         If NumberOfProduct > 0 Then
             Quere = "SELECT * FROM ContenutoFattura WHERE Fattura=" & IDdocumento
             Dim CmdSQLProduct As New OleDb.OleDbCommand(Quere, objConnection)
-            Dim SQLrecordProduct As OleDb.OleDbDataReader = CmdSQLProduct.ExecuteReader
+            SQLrecordProduct = CmdSQLProduct.ExecuteReader
             For i As Integer = 0 To NumberOfProduct - 1 Step 1
                 SQLrecordProduct.Read()
                 If SQLrecordProduct(2).ToString.Contains(" (AD)") Or FattAGGAD = 1 Then
-                    If SQLrecordProduct(6) = 0 Or Not IsNumeric(SQLrecordProduct(6)) Then
+                    If Not IsNumeric(SQLrecordProduct(6)) OrElse SQLrecordProduct(6) = 0 Then
 
                         TotImporto += Math.Round(SQLrecordProduct(4) * SQLrecordProduct(9), 2, MidpointRounding.AwayFromZero)
                     Else
@@ -180,10 +181,14 @@ Partial Public Class SistemaTSGestione
             SQLrecordProduct.Close()
         End If
 
+        Finally
+            If SQLrecordFattura IsNot Nothing AndAlso Not SQLrecordFattura.IsClosed Then SQLrecordFattura.Close()
+            If SQLrecordProduct IsNot Nothing AndAlso Not SQLrecordProduct.IsClosed Then SQLrecordProduct.Close()
         If objConnection.State = 1 Then
             objConnection.Close()
 
         End If
+        End Try
 
         Return TotImporto
     End Function
@@ -220,7 +225,7 @@ Partial Public Class SistemaTSGestione
             For i As Integer = 0 To NumberOfProduct - 1 Step 1
                 SQLrecordProduct.Read()
                 If SQLrecordProduct(6).ToString.Contains(" (AD)") Or FattAGGAD = 1 Then
-                    If SQLrecordProduct(13) = 0 Or Not IsNumeric(SQLrecordProduct(13)) Then
+                    If Not IsNumeric(SQLrecordProduct(13)) OrElse SQLrecordProduct(13) = 0 Then
                         TotImporto += SQLrecordProduct(12)
                     Else
                         TotImporto += SQLrecordProduct(12)
@@ -308,8 +313,7 @@ Partial Public Class SistemaTSGestione
         Dispositivo = CercaCassa()
 
         Controllo = True
-        FolderBrowserDialog1.ShowDialog()
-        If Not Directory.Exists(FolderBrowserDialog1.SelectedPath) Then
+        If FolderBrowserDialog1.ShowDialog() <> DialogResult.OK OrElse Not Directory.Exists(FolderBrowserDialog1.SelectedPath) Then
 
             Exit Sub
 
@@ -504,11 +508,12 @@ Partial Public Class SistemaTSGestione
         End If
 
         ProgressBar7.Value = 0
+        PDFpronti = 0
+        PDFnonpronti = 0
 
         If DataGridView1.RowCount > 0 Then
 
-            FolderBrowserDialog2.ShowDialog()
-            If Not Directory.Exists(FolderBrowserDialog2.SelectedPath) Then
+            If FolderBrowserDialog2.ShowDialog() <> DialogResult.OK OrElse Not Directory.Exists(FolderBrowserDialog2.SelectedPath) Then
 
                 Exit Sub
 
@@ -579,8 +584,11 @@ Partial Public Class SistemaTSGestione
 
                     Dim bytePDF As Byte() = outputPdf.esitiPositivi.dettagliEsito.pdf
                     Dim fileStreamPDF As New FileStream(Cartella & "\" & "Esito_" & ProtocolloM & ".pdf", FileMode.Create)
-                    fileStreamPDF.Write(bytePDF, 0, bytePDF.Length)
-                    fileStreamPDF.Close()
+                    Try
+                        fileStreamPDF.Write(bytePDF, 0, bytePDF.Length)
+                    Finally
+                        fileStreamPDF.Close()
+                    End Try
 
                     Exit Sub
 
@@ -594,6 +602,16 @@ Partial Public Class SistemaTSGestione
 
         Catch ex As Exception
             MessageBox.Show(ex.Message)
+        Finally
+            Try
+                If clientPdf.State = System.ServiceModel.CommunicationState.Faulted Then
+                    clientPdf.Abort()
+                Else
+                    clientPdf.Close()
+                End If
+            Catch
+                clientPdf.Abort()
+            End Try
         End Try
 
     End Sub
