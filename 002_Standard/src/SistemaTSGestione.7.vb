@@ -62,11 +62,11 @@ Partial Public Class SistemaTSGestione
         Dim NumRata As String = ""
         PresenteAltro = True
 
-        ' The dialog result is not read. The export runs whenever SelectedPath names an existing
+        ' The export runs only when a folder is confirmed and SelectedPath names an existing
         ' folder.
-        FolderBrowserDialog1.ShowDialog()
+        Dim EsitoCartella As System.Windows.Forms.DialogResult = FolderBrowserDialog1.ShowDialog()
 
-        If System.IO.Directory.Exists(FolderBrowserDialog1.SelectedPath) = True Then
+        If EsitoCartella = System.Windows.Forms.DialogResult.OK AndAlso System.IO.Directory.Exists(FolderBrowserDialog1.SelectedPath) = True Then
             Try
                 Dim i As Integer
                 For i = 0 To DataGridView1.RowCount - 1 Step 1
@@ -81,7 +81,7 @@ Partial Public Class SistemaTSGestione
 
                     NFatt = DataGridView1.Item(4, i).Value
                     Data = DataGridView1.Item(5, i).Value
-                    ' The total stays as text and is written into importo exactly as returned.
+                    ' The total stays as text; importo is written with a point for its decimal comma.
                     ImportoResiduo = RicavaTotaleFattura(DataGridView1.Item(1, i).Value)
                     Cf = DataGridView1.Item(2, i).Value
                     ' In VB, comparing a String with Nothing using = is also true for an empty
@@ -93,7 +93,7 @@ Partial Public Class SistemaTSGestione
                     End If
 
                     ' Commas are stripped only for this check. For example, "1,234.50" is tested
-                    ' as "1234.50", but the original text is what gets written.
+                    ' as "1234.50".
                     If Not IsNumeric(ImportoResiduo.ToString.Replace(",", "")) Then
                         PresenteAltro = False
                     End If
@@ -139,7 +139,7 @@ Partial Public Class SistemaTSGestione
                             cell += vbTab & "<cfCittadino>" & Cf & "</cfCittadino>" & vbNewLine
                             cell += vbTab & "<voceSpesa>" & vbNewLine
                             cell += vbTab & vbTab & " <tipoSpesa>AD</tipoSpesa>" & vbNewLine
-                            cell += vbTab & vbTab & " <importo>" & ImportoResiduo & "</importo>" & vbNewLine
+                            cell += vbTab & vbTab & " <importo>" & ImportoResiduo.Replace(",", ".") & "</importo>" & vbNewLine
                             cell += vbTab & "</voceSpesa>" & vbNewLine
 
                             cell += "</documentoSpesa>" & vbNewLine
@@ -176,7 +176,7 @@ Partial Public Class SistemaTSGestione
                                 cell += vbTab & "<cfCittadino>" & Cf & "</cfCittadino>" & vbNewLine
                                 cell += vbTab & "<voceSpesa>" & vbNewLine
                                 cell += vbTab & vbTab & " <tipoSpesa>AD</tipoSpesa>" & vbNewLine
-                                cell += vbTab & vbTab & " <importo>" & ImportoResiduo & "</importo>" & vbNewLine
+                                cell += vbTab & vbTab & " <importo>" & ImportoResiduo.Replace(",", ".") & "</importo>" & vbNewLine
                                 cell += vbTab & "</voceSpesa>" & vbNewLine
 
                                 cell += "</documentoSpesa>" & vbNewLine
@@ -256,11 +256,11 @@ Partial Public Class SistemaTSGestione
         Dim NumRata As String = ""
         PresenteAltro = True
 
-        ' The dialog result is not read. The export runs whenever SelectedPath names an existing
+        ' The export runs only when a folder is confirmed and SelectedPath names an existing
         ' folder.
-        FolderBrowserDialog1.ShowDialog()
+        Dim EsitoCartella As System.Windows.Forms.DialogResult = FolderBrowserDialog1.ShowDialog()
 
-        If System.IO.Directory.Exists(FolderBrowserDialog1.SelectedPath) = True Then
+        If EsitoCartella = System.Windows.Forms.DialogResult.OK AndAlso System.IO.Directory.Exists(FolderBrowserDialog1.SelectedPath) = True Then
             Try
                 Dim i As Integer
                 For i = 0 To DataGridView1.RowCount - 1 Step 1
@@ -284,7 +284,7 @@ Partial Public Class SistemaTSGestione
                         PresenteAltro = False
                     End If
 
-                    ' The commas are removed only for this check. The emitted importo keeps them.
+                    ' The commas are removed only for this check.
                     If Not IsNumeric(ImportoResiduo.ToString.Replace(",", "")) Then
                         PresenteAltro = False
                     End If
@@ -323,14 +323,14 @@ Partial Public Class SistemaTSGestione
                             cell += vbTab & "<cfCittadino>" & Cf & "</cfCittadino>" & vbNewLine
                             cell += vbTab & "<voceSpesa>" & vbNewLine
                             cell += vbTab & vbTab & " <tipoSpesa>AD</tipoSpesa>" & vbNewLine
-                            cell += vbTab & vbTab & " <importo>" & ImportoResiduo & "</importo>" & vbNewLine
+                            cell += vbTab & vbTab & " <importo>" & ImportoResiduo.Replace(",", ".") & "</importo>" & vbNewLine
                             cell += vbTab & "</voceSpesa>" & vbNewLine
 
                             cell += "</documentoSpesa>" & vbNewLine
 
                         Else
                             ' When FattSoloAD is 0, non-positive amounts are still exported as AD
-                            ' with their original text.
+                            ' documents.
                             If FattSoloAD = 0 Then
                                 Dim m, g As String
                                 m = ""
@@ -360,7 +360,7 @@ Partial Public Class SistemaTSGestione
                                 cell += vbTab & "<cfCittadino>" & Cf & "</cfCittadino>" & vbNewLine
                                 cell += vbTab & "<voceSpesa>" & vbNewLine
                                 cell += vbTab & vbTab & " <tipoSpesa>AD</tipoSpesa>" & vbNewLine
-                                cell += vbTab & vbTab & " <importo>" & ImportoResiduo & "</importo>" & vbNewLine
+                                cell += vbTab & vbTab & " <importo>" & ImportoResiduo.Replace(",", ".") & "</importo>" & vbNewLine
                                 cell += vbTab & "</voceSpesa>" & vbNewLine
 
                                 cell += "</documentoSpesa>" & vbNewLine
