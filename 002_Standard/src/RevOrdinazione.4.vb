@@ -84,6 +84,7 @@ L0:
         ' A successful run also falls through to L0, but Err.Number is then 0, so the message and
         ' the log entry appear only after a failure.
         If Err.Number <> 0 Then
+            If objConnection.State <> ConnectionState.Closed Then objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString() & " in Form " & Me.Name.ToString() & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.", MsgBoxStyle.OkOnly)
             ' Appends one line per failure to Error.log in the application folder. The day, month,
             ' year, hour and minute are written without zero padding.
@@ -121,6 +122,7 @@ L0:
         End If
 L0:
         If Err.Number <> 0 Then
+            If objConnection.State <> ConnectionState.Closed Then objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString() & " in Form " & Me.Name.ToString() & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.", MsgBoxStyle.OkOnly)
             File.AppendAllText(Application.StartupPath & "\Error.log", DateTime.Now.Day.ToString() & "/" & DateTime.Now.Month.ToString() & "/" & DateTime.Now.Year.ToString() & " Ora:" & CStr(DateTime.Now.Hour) & ":" & CStr(DateTime.Now.Minute) & " - Error Number: " & CStr(Err.Number) & " Line:" & CStr(Err.Erl) & " in Form " & Me.Name.ToString() & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
         End If
@@ -159,7 +161,7 @@ L0:
         ' Button5 is enabled only when all six fields are filled and the amount does not exceed
         ' price times quantity. For example, price 10,50 with quantity 2 gives 21, so an amount of
         ' 25,00 disables it.
-        If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And Not (importo > totale) Then
+        If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And IsNumeric(TextBox14.Text) And Not (importo > totale) Then
             Button5.Enabled = True
         Else
             Button5.Enabled = False
@@ -170,7 +172,7 @@ L0:
         On Error Resume Next
         Dim importo As Double = CDbl(TextBox14.Text) * 1
         Dim totale As Double = CDbl(TextBox12.Text) * 1 * CDbl(TextBox10.Text)
-        If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And Not (importo > totale) Then
+        If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And IsNumeric(TextBox14.Text) And Not (importo > totale) Then
             Button5.Enabled = True
         Else
             Button5.Enabled = False
@@ -215,7 +217,7 @@ L0:
             importo = CDbl(TextBox14.Text)
         End If
         Dim totale As Double = CDbl(TextBox12.Text) * 1 * CDbl(TextBox10.Text)
-        If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And Not (importo > totale) Then
+        If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And IsNumeric(TextBox14.Text) And Not (importo > totale) Then
             Button5.Enabled = True
         Else
             Button5.Enabled = False
@@ -257,7 +259,7 @@ L0:
         On Error Resume Next
         Dim importo As Double = CDbl(TextBox14.Text) * 1
         Dim totale As Double = CDbl(TextBox12.Text) * 1 * CDbl(TextBox10.Text)
-        If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And Not (importo > totale) Then
+        If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And IsNumeric(TextBox14.Text) And Not (importo > totale) Then
             Button5.Enabled = True
         Else
             Button5.Enabled = False
@@ -268,7 +270,7 @@ L0:
         On Error Resume Next
         Dim importo As Double = CDbl(TextBox14.Text)
         Dim totale As Double = CDbl(TextBox12.Text) * 1 * CDbl(TextBox10.Text)
-        If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And Not (importo > totale) Then
+        If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And IsNumeric(TextBox14.Text) And Not (importo > totale) Then
             Button5.Enabled = True
         Else
             Button5.Enabled = False
@@ -279,7 +281,7 @@ L0:
         On Error Resume Next
         Dim importo As Double = CDbl(TextBox14.Text)
         Dim totale As Double = CDbl(TextBox12.Text) * 1 * CDbl(TextBox10.Text)
-        If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And Not (importo > totale) Then
+        If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And IsNumeric(TextBox14.Text) And Not (importo > totale) Then
             Button5.Enabled = True
         Else
             Button5.Enabled = False
