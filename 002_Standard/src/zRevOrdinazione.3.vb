@@ -150,6 +150,7 @@ Err_:
             ' Int(2.04) = 2, and 40 rows gives Int(2.99) = 2.
             NumPagine = Int(1 + (DataGridView1.Rows.Count / 20 - 0.01))
         End If
+        If PrintPreviewDialog1 IsNot Nothing Then PrintPreviewDialog1.Dispose()
         PrintPreviewDialog1 = New System.Windows.Forms.PrintPreviewDialog
         PrintPreviewDialog1.Document = PrintDocument1
 
