@@ -51,6 +51,9 @@ Partial Public Class zRevOrdinazione
 ' so a clean load shows nothing and logs nothing.
 Errore_Handler:
         If Err.Number <> 0 Then
+            If objConnection.State = ConnectionState.Open Then
+                objConnection.Close()
+            End If
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbNewLine & "Contattare il Fornitore del Software per segnalare l'errore.")
             ' Day, month, hour and minute are written without zero padding, so 9:05 is logged as
             ' 9:5.
