@@ -374,7 +374,7 @@ catturaErrore:
             Dim cmd2 As New OleDbCommand(SQL2, objConnection)
             Dim reader2 As OleDbDataReader = cmd2.ExecuteReader()
 
-            reader2.Read()
+            If Not reader2.Read() Then reader2.Close()
 
             DataGridView2.Rows(0).Cells(1).Value = reader2(0) & "%"
             DataGridView2.Rows(1).Cells(1).Value = reader2(1) & "%"
