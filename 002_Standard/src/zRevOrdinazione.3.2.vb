@@ -134,7 +134,7 @@ Partial Public Class zRevOrdinazione
         DA9 = objCmd9.ExecuteScalar
 
         ' The shop's own details are copied only when DatiOrdinazione holds exactly one row. With
-        ' zero or several rows, the fields stay "" and the issuer copy below is blanked.
+        ' zero or several rows, the issuer copy below is left as it was.
         stm1 = "SELECT count(*) FROM DatiOrdinazione"
         command = New MySqlClient.MySqlCommand(stm1, objConnection)
         reader = command.ExecuteReader
@@ -188,7 +188,7 @@ Partial Public Class zRevOrdinazione
         com0.Parameters.AddWithValue("@Reg", reg)
         com0.Parameters.AddWithValue("@Logo", logo)
 
-        resul0 = com0.ExecuteScalar
+        If Dat = 1 Then resul0 = com0.ExecuteScalar
 
         ' The supplier ID comes from CLIENTE at ComboBox1's selected index. With no selection the
         ' index is -1, which is outside the array.
