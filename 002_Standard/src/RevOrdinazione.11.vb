@@ -111,9 +111,9 @@ Partial Public Class RevOrdinazione
             Dim Vprezzoscontatounitario As Double = Math.Round(VeddiPrezzo * VeddiQuantita - VeddiScontoNormale, 2, MidpointRounding.AwayFromZero)
 
             Dim VvalorescontonormaleConIva As Double = Math.Round(Vprezzoscontatounitario * VeddiIva / 100, 2, MidpointRounding.AwayFromZero)
-            ' Example with price 100, quantity 2, discount 10 and VAT 22: (100 + (100 - 5) × 0.22)
-            ' × 2 - 10 = 231.8.
-            Dim Vimportoscontatoivato = Math.Round((VeddiPrezzo + (VeddiPrezzo - VeddiScontoNormale / VeddiQuantita) * VeddiIva / 100) * VeddiQuantita - VeddiScontoNormale, 2, MidpointRounding.AwayFromZero)
+            ' Example with price 100, quantity 2, discount 10 and VAT 22: 200 + (200 - 10) × 0.22 -
+            ' 10 = 231.8. It does not divide by the quantity, so a quantity of 0 gives a finite value.
+            Dim Vimportoscontatoivato = Math.Round(VeddiPrezzo * VeddiQuantita + (VeddiPrezzo * VeddiQuantita - VeddiScontoNormale) * VeddiIva / 100 - VeddiScontoNormale, 2, MidpointRounding.AwayFromZero)
 
 
             DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(8).Value = Vimportoscontatoivato
@@ -160,16 +160,17 @@ L0:
 
         Dim sqlCmd As New OleDb.OleDbCommand(strSql, objConnection)
         sqlCmd.Parameters.AddWithValue("@ARTIVA", strFind)
-        Dim sqlDataReader As OleDb.OleDbDataReader
+        Dim sqlDataReader As OleDb.OleDbDataReader = Nothing
 
-        sqlDataReader = sqlCmd.ExecuteReader()
-        sqlDataReader.Read()
-        Me.TextBox13.Text = sqlDataReader(0).ToString
-        sqlDataReader.Close()
-
-        If objConnection.State = ConnectionState.Open Then
-            objConnection.Close()
-        End If
+        Try
+            sqlDataReader = sqlCmd.ExecuteReader()
+            If sqlDataReader.Read() Then Me.TextBox13.Text = sqlDataReader(0).ToString
+        Finally
+            If sqlDataReader IsNot Nothing Then sqlDataReader.Close()
+            If objConnection.State = ConnectionState.Open Then
+                objConnection.Close()
+            End If
+        End Try
 
     End Sub
 
