@@ -165,6 +165,7 @@ Partial Public Class RevOrdinazione
         If objConnection.State = ConnectionState.Open Then objConnection.Close()
         Exit Sub
 Err_Form:
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
         If Err.Number Then
             MsgBox("Unexpected error" + Err.Number.ToString + " in Form " + Me.Name.ToString + ControlChars.CrLf + "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim objStreamWriter As New IO.StreamWriter(Application.StartupPath & "\Error.log", True)
@@ -258,10 +259,9 @@ Err_Form:
                     Dim TOTALE As Double = Math.Round((SCONTOV * QTA) - SCONTOA, 2, MidpointRounding.AwayFromZero)
                     Dim TOTALEPERCENTUALE As Double = Math.Round(TOTALE * SCONTOP / 100, 2, MidpointRounding.AwayFromZero)
                     ' Worked example: unit price 10, quantity 3, fixed amount 6 and SCONTOP 22
-                    ' give (10 + (10 - 6/3) * 22/100) * 3 - 6 = (10 + 1.76) * 3 - 6 = 29.28. With
-                    ' quantity 0 the Double division gives infinity and the total becomes NaN
-                    ' instead of raising an error.
-                    Dim TOTALEFINALEI As Object = Math.Round(((SCONTOV + (SCONTOV - SCONTOA / QTA) * SCONTOP / 100) * QTA) - SCONTOA, 2, MidpointRounding.AwayFromZero)
+                    ' give 30 + (30 - 6) * 22/100 - 6 = 29.28. It does not divide by the
+                    ' quantity, so quantity 0 gives a finite total.
+                    Dim TOTALEFINALEI As Object = Math.Round((SCONTOV * QTA) + ((SCONTOV * QTA) - SCONTOA) * SCONTOP / 100 - SCONTOA, 2, MidpointRounding.AwayFromZero)
                     DataGridView1.Rows(i).Cells(8).Value = TOTALEFINALEI  'CARICO TOTALE
                 Else
                     Dim SCONTOP As Integer = CType(Percentuale * 100, Integer)
@@ -304,6 +304,7 @@ Err_Form:
         If objConnection.State = ConnectionState.Open Then objConnection.Close()
         Exit Sub
 Err_Form:
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
         If Err.Number Then
             MsgBox("Unexpected error" + Err.Number.ToString + " in Form " + Me.Name.ToString + ControlChars.CrLf + "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim objStreamWriter As New IO.StreamWriter(Application.StartupPath & "\Error.log", True)
