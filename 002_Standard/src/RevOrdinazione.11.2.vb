@@ -257,16 +257,16 @@ Partial Public Class RevOrdinazione
             qualeaIVA = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(6).Value
             valspesegen1 = Math.Round(nettomerceprezzo * qassociata - nSconto, 2, MidpointRounding.AwayFromZero)
             valespeseaccessorie1 = Math.Round(valspesegen1 * qualeaIVA / 100, 2, MidpointRounding.AwayFromZero)
-            ' Gross total of a discounted line, with the discount spread per unit before VAT is
-            ' added. For price 10, quantity 2, discount 4 and VAT 22: (10 + (10 - 2) * 22 / 100) *
-            ' 2 - 4 = 19.52, which equals net 16 plus VAT 3.52.
-            value = Math.Round(((nettomerceprezzo + (nettomerceprezzo - nSconto / qassociata) * qualeaIVA / 100) * qassociata) - nSconto, 2, MidpointRounding.AwayFromZero)
+            ' Gross total of a discounted line, VAT added on the line amount less the discount.
+            ' For price 10, quantity 2, discount 4 and VAT 22: 20 + (20 - 4) * 22 / 100 - 4 =
+            ' 19.52, which equals net 16 plus VAT 3.52. A quantity of 0 gives a finite value.
+            value = Math.Round(nettomerceprezzo * qassociata + (nettomerceprezzo * qassociata - nSconto) * qualeaIVA / 100 - nSconto, 2, MidpointRounding.AwayFromZero)
 
             DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(8).Value = value
         Else
             Double.TryParse(TextBox12.Text, nettomerceprezzo)
             nettomerceprezzo = Math.Round(nettomerceprezzo, 3, MidpointRounding.AwayFromZero)
-            nettomerceprezzo = nettomerceprezzo.ToString & resto
+            nettomerceprezzo = nettomerceprezzo.ToString
             multi2 = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(9).Value * DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(6).Value / 100
             vsomma = nettomerceprezzo + multi2 - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value
             ' The unit gross amount is rounded to 2 decimals before multiplying by quantity. For
@@ -301,7 +301,7 @@ errorHandler:
 
     Private Sub ComboBox6_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox6.SelectedIndexChanged
         Dim ObjcmdProduct As OleDb.OleDbCommand
-        Dim myReader As OleDb.OleDbDataReader
+        Dim myReader As OleDb.OleDbDataReader = Nothing
 
         ' The connection is opened only if it is closed, and it is closed again after the lookup.
         If objConnection.State = ConnectionState.Closed Then
@@ -315,17 +315,15 @@ errorHandler:
 
         ObjcmdProduct = New OleDb.OleDbCommand(strSQLProduct, objConnection)
         ObjcmdProduct.Parameters.AddWithValue("?", UPPERTXT)
-        myReader = ObjcmdProduct.ExecuteReader()
-        myReader.Read()
-
-        TextBox13.Text = myReader.Item(0).ToString
-
-        myReader.Close()
-
-
-        If objConnection.State = ConnectionState.Open Then
-            objConnection.Close()
-        End If
+        Try
+            myReader = ObjcmdProduct.ExecuteReader()
+            If myReader.Read() Then TextBox13.Text = myReader.Item(0).ToString
+        Finally
+            If myReader IsNot Nothing Then myReader.Close()
+            If objConnection.State = ConnectionState.Open Then
+                objConnection.Close()
+            End If
+        End Try
 
 
     End Sub
