@@ -309,9 +309,9 @@ Err_Line:   ' Error-handling routines.
                     a12b = Math.Round(((a11 * a10) - a12), 2, MidpointRounding.AwayFromZero)
                     a12b = Math.Round((a12b * scontomolt2) / 100, 2, MidpointRounding.AwayFromZero)
                     ' Example with unit value 10 (a11), quantity 2 (a10), cell-7 amount 4 (a12)
-                    ' and 10 percent: (10 + (10 - 4 / 2) * 10 / 100) * 2 - 4 = 10.8 * 2 - 4 =
-                    ' 17.6. A quantity of 0 divides by zero and the cell gets NaN.
-                    a13f = Math.Round(((a11 + ((a11 - (a12 / a10)) * scontomolt2 / 100)) * a10) - a12, 2, MidpointRounding.AwayFromZero)
+                    ' and 10 percent: 20 + (20 - 4) * 10 / 100 - 4 = 17.6. It does not divide by
+                    ' the quantity, so a quantity of 0 gives a finite value.
+                    a13f = Math.Round((a11 * a10) + ((a11 * a10) - a12) * scontomolt2 / 100 - a12, 2, MidpointRounding.AwayFromZero)
                     DataGridView1.Rows(i).Cells(8).Value = a13f
                 Else
                     Dim scontomolt2 As Integer
