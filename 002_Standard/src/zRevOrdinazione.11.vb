@@ -196,14 +196,14 @@ errHand:
     sistemadecimaliMOD()
     Button2.Visible = False
     ' From here on an error skips the failing statement. A TextBox14 or TextBox12 that does not
-    ' parse leaves its variable at 0, and the emptiness checks below then decide the button.
+    ' parse leaves its variable at 0; a TextBox14 that is not a number keeps the button off.
     On Error Resume Next
     Dim VALnuovoSconto, PrezzoMax As Double
     VALnuovoSconto = CDbl(TextBox14.Text) * 1
     PrezzoMax = CDbl(TextBox12.Text) * 1 * CDbl(TextBox10.Text)
     ' The discount may equal, but not exceed, TextBox12 times TextBox10. Example: 25,00 times 2
     ' allows a discount of up to 50.
-    If Not TextBox10.Text = "" And Not TextBox11.Text = "" And Not TextBox12.Text = "" And Not TextBox14.Text = "" And Not ComboBox2.Text = "" And Not ComboBox3.Text = "" And Not VALnuovoSconto > PrezzoMax Then
+    If Not TextBox10.Text = "" And Not TextBox11.Text = "" And Not TextBox12.Text = "" And Not TextBox14.Text = "" And Not ComboBox2.Text = "" And Not ComboBox3.Text = "" And IsNumeric(TextBox14.Text) And Not VALnuovoSconto > PrezzoMax Then
       Button5.Enabled = True
     Else
       Button5.Enabled = False
