@@ -118,9 +118,9 @@ Partial Public Class zRevOrdinazione
 
             PD6 = Math.Round(PD1 * PD3 - PD2, 2, MidpointRounding.AwayFromZero)
             PD7 = Math.Round(PD6 * PD5 / 100, 2, MidpointRounding.AwayFromZero)
-            ' Example: price 10, quantity 2, discount 4, rate 22 gives (10 + (10 - 2) * 0.22) * 2
-            ' - 4 = 19.52.
-            PD7A = Math.Round((PD1 + (PD1 - (PD2 / PD3)) * PD5 / 100) * PD3 - (PD2), 2, MidpointRounding.AwayFromZero)
+            ' Example: price 10, quantity 2, discount 4, rate 22 gives 20 + (20 - 4) * 0.22 - 4 =
+            ' 19.52. It does not divide by the quantity, so a quantity of 0 gives a finite value.
+            PD7A = Math.Round(PD1 * PD3 + (PD1 * PD3 - PD2) * PD5 / 100 - (PD2), 2, MidpointRounding.AwayFromZero)
             PD8 = PD7A
             'giusta
             DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(8).Value = PD8
@@ -162,11 +162,8 @@ Errore:
         objCommand.Parameters.AddWithValue("@ARTIVA", ARTIVA)
         objReader = objCommand.ExecuteReader()
         Try
-            ' Read elements
-            objReader.Read()
-
-            ' Only the first returned row is read into TextBox13.
-            TextBox13.Text = objReader.Item(0).ToString
+            ' Only the first returned row is read into TextBox13; with none it is left as it is.
+            If objReader.Read() Then TextBox13.Text = objReader.Item(0).ToString
         Finally
             objReader.Close()
 
