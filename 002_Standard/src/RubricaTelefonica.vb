@@ -426,6 +426,7 @@ Gestione: If Err.Number <> 0 Then
         End If
     End Sub
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
+        If TextBox1.Text <> "" Then TextBox1_TextChanged(TextBox1, EventArgs.Empty)
         RiempiLista()
     End Sub
 
@@ -446,6 +447,7 @@ Gestione: If Err.Number <> 0 Then
 
         ' A new preview dialog is built on each click. The page counters above must be set before
         ' ShowDialog, because the preview starts raising PrintPage right away.
+        If PrintPreviewDialog1 IsNot Nothing Then PrintPreviewDialog1.Dispose()
         PrintPreviewDialog1 = New PrintPreviewDialog()
         ' The list is printed in landscape. The printer named in Principale.TextBox8 is used when
         ' that box is not empty.
