@@ -576,6 +576,7 @@ errorHandler:
     ''' The grid is filled only on this click, not while the keyword is being typed.
     ''' </summary>
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+        If TextBox1.Text <> "" Then TextBox1_TextChanged(TextBox1, EventArgs.Empty)
         RiempiLista()
     End Sub
 
@@ -598,6 +599,7 @@ errorHandler:
         End If
 
         ' A new preview dialog is created on every click, replacing the one built by the designer.
+        If PrintPreviewDialog1 IsNot Nothing Then PrintPreviewDialog1.Dispose()
         PrintPreviewDialog1 = New PrintPreviewDialog()
 
         ' The list is laid out for landscape sheets; the 30 rows per page and the 25-unit row
