@@ -79,6 +79,7 @@ L0:
             Dim Filename = Application.StartupPath & "\Error.log"
 
             File.AppendAllText(Filename, Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " + Me.Name.ToString + " - Descrizione Tecnica: " & Err.Description & vbCrLf)
+            If objreadercount IsNot Nothing AndAlso Not objreadercount.IsClosed Then objreadercount.Close()
             If objReader IsNot Nothing AndAlso Not objReader.IsClosed Then objReader.Close()
             If objConnection.State = ConnectionState.Open Then objConnection.Close()
         End If
