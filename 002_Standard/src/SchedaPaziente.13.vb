@@ -275,7 +275,7 @@ Partial Public Class SchedaPaziente
                 ComboBoxPachimetriaID.Items.Add(DataReader2.Item(0))
             Next
             DataReader2.Close()
-            ComboBoxPachimetria.SelectedIndex = ComboBoxPachimetria.SelectionStart
+            ComboBoxPachimetria.SelectedIndex = 0
         Else
             ComboBoxPachimetria.Enabled = False
             ComboBoxPachimetria.Text = "Nessuna Pachimetria"
@@ -317,7 +317,7 @@ Partial Public Class SchedaPaziente
                 ComboBoxGonioscopiaID.Items.Add(DataReader2.Item(0))
             Next
             DataReader2.Close()
-            ComboBoxGonioscopia.SelectedIndex = ComboBoxGonioscopia.SelectionStart
+            ComboBoxGonioscopia.SelectedIndex = 0
         Else
             ComboBoxGonioscopia.Enabled = False
             ComboBoxGonioscopia.Text = "Nessuna Gonioscopia"
@@ -356,7 +356,7 @@ Partial Public Class SchedaPaziente
                 ComboBoxTestHessLancasterID.Items.Add(DataReader2.Item(0))
             Next
             DataReader2.Close()
-            ComboBoxTestHessLancaster.SelectedIndex = ComboBoxTestHessLancaster.SelectionStart
+            ComboBoxTestHessLancaster.SelectedIndex = 0
         Else
             ComboBoxTestHessLancaster.Enabled = False
             ComboBoxTestHessLancaster.Text = "Nessun Test Hess Lancaster"
@@ -394,7 +394,7 @@ Partial Public Class SchedaPaziente
                 ComboBoxOCTID.Items.Add(DataReader2.Item(0))
             Next
             DataReader2.Close()
-            ComboBoxOCT.SelectedIndex = ComboBoxOCT.SelectionStart
+            ComboBoxOCT.SelectedIndex = 0
         Else
             ComboBoxOCT.Enabled = False
             ComboBoxOCT.Text = "Nessun OCT"
@@ -432,7 +432,7 @@ Partial Public Class SchedaPaziente
                 ComboBoxCampoVisivoID.Items.Add(DataReader2.Item(0))
             Next
             DataReader2.Close()
-            ComboBoxCampoVisivo.SelectedIndex = ComboBoxCampoVisivo.SelectionStart
+            ComboBoxCampoVisivo.SelectedIndex = 0
         Else
             ComboBoxCampoVisivo.Enabled = False
             ComboBoxCampoVisivo.Text = "Nessun Campo Visivo"
@@ -470,7 +470,7 @@ Partial Public Class SchedaPaziente
                 ComboBoxTopografiaID.Items.Add(DataReader2.Item(0))
             Next
             DataReader2.Close()
-            ComboBoxTopografia.SelectedIndex = ComboBoxTopografia.SelectionStart
+            ComboBoxTopografia.SelectedIndex = 0
         Else
             ComboBoxTopografia.Enabled = False
             ComboBoxTopografia.Text = "Nessun Topografia"
