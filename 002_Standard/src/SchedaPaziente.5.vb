@@ -37,7 +37,7 @@ Partial Public Class SchedaPaziente
                 Me.ComboBoxRefrazioneID.Items.Add(objReader2.Item(0))
             Next
             objReader2.Close()
-            Me.ComboBoxRefrazione.SelectedIndex = Me.ComboBoxRefrazione.SelectionStart
+            Me.ComboBoxRefrazione.SelectedIndex = 0
         Else
             Me.ComboBoxRefrazione.Enabled = False
             ' With no rows the list is disabled, and "0" in the ID box marks that no refraction
@@ -80,7 +80,7 @@ Partial Public Class SchedaPaziente
                 Me.ComboBoxEsameObiettivoID.Items.Add(objReader2.Item(0))
             Next
             objReader2.Close()
-            Me.ComboBoxEsameObiettivo.SelectedIndex = Me.ComboBoxEsameObiettivo.SelectionStart
+            Me.ComboBoxEsameObiettivo.SelectedIndex = 0
         Else
             Me.ComboBoxEsameObiettivo.Enabled = False
             ' With no rows the list is disabled, and "0" in the ID box marks that no exam exists.
