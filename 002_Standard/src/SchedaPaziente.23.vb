@@ -409,7 +409,7 @@ Partial Public Class SchedaPaziente
                 ComboBoxOrtotticaID.Items.Add(rdr1.Item(0))
             Next
             rdr1.Close()
-            ComboBoxOrtottica.SelectedIndex = ComboBoxOrtottica.SelectionStart
+            ComboBoxOrtottica.SelectedIndex = 0
         Else
             ' With no visits, the ID text is set to "0" so later CInt calls on it still parse.
             ComboBoxOrtottica.Enabled = False
