@@ -563,9 +563,12 @@ Partial Public Class SchedaPaziente
         sql = "UPDATE OC_Patologie  SET "
         ' The column name is "Testo_" plus the combo text. For example, Cornea_OD becomes
         ' [Testo_Cornea_OD]. The brackets allow names with spaces or accents, such as Motilità.
-        ' Any "]" is removed so it cannot close the bracket early. The combo text must match an
-        ' existing column suffix exactly, or the database rejects the statement.
-        sql = sql & "[Testo_" & ComboBoxCampoPatologia.Text.Replace("]", "") & "]='" & TextBoxPatologie.Text.Replace("'", "''") & "' WHERE ID=" & CLng(Val(TextBoxPrescrizioneID.Text))
+        ' Any "]" is removed so it cannot close the bracket early. The two cover tests' items are
+        ' mapped to their columns, as in CaricaCampo.
+        Dim NomeCampo As String = ComboBoxCampoPatologia.Text
+        If NomeCampo = "Cover_Test_Lontano" Then NomeCampo = "Cover_Test"
+        If NomeCampo = "Cover_Test_Vicino" Then NomeCampo = "Cover_Test2"
+        sql = sql & "[Testo_" & NomeCampo.Replace("]", "") & "]='" & TextBoxPatologie.Text.Replace("'", "''") & "' WHERE ID=" & CLng(Val(TextBoxPrescrizioneID.Text))
 
         objCommand1 = New OleDbCommand(sql, objConnection)
         objDataAdapter1 = objCommand1.ExecuteScalar()
