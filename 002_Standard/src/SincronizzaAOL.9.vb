@@ -116,11 +116,16 @@ Partial Public Class SincronizzaAOL
                         carat = ""
                     End If
 
+                    Dim Prima As Integer = Quer3.Length
                     If tipocolonna(U).Replace("String", "Text").Replace("Int32", "Int").Replace("DateTime", "Date") = "Date" Then
-                        Dim datavera As DateTime = rdr3(U)
-                        ' Dates go in as literals with the time dropped and no zero padding, so 5
-                        ' March 2024 becomes '2024-3-5 00:00:00'.
-                        Quer3 = Quer3 & carat & datavera.Year & "-" & datavera.Month & "-" & datavera.Day & " 00:00:00" & carat & ","
+                        If IsDBNull(rdr3(U)) Then
+                            Quer3 = Quer3 & "Null,"
+                        Else
+                            Dim datavera As DateTime = rdr3(U)
+                            ' Dates go in as literals with the time dropped and no zero padding, so 5
+                            ' March 2024 becomes '2024-3-5 00:00:00'. An empty date goes in as Null.
+                            Quer3 = Quer3 & carat & datavera.Year & "-" & datavera.Month & "-" & datavera.Day & " 00:00:00" & carat & ","
+                        End If
                     Else
                         If nomecolonna(U) = "ID" Then
                             ' The local ID is sent as a parameter, followed by Null for the next
@@ -129,8 +134,7 @@ Partial Public Class SincronizzaAOL
                         Else
                             If nomecolonna(U) = "IDCliente" Or nomecolonna(U) = "IDCLIENTE" Or nomecolonna(U) = "Cliente" Then
                                 ' IDCliente pairs each local customer ID (index 1) with its online
-                                ' ID (index 2). With no match nothing is appended, so the value
-                                ' count falls short and the insert fails in the Try below.
+                                ' ID (index 2). With no match the value is Null.
                                 For K = 0 To NUMEROCLI - 1 Step 1
                                     If IDCliente(K, 1).ToString = rdr3(U).ToString Then
                                         Quer3 = Quer3 & carat & IDCliente(K, 2).ToString.Replace("'", "''") & carat & ","
@@ -139,7 +143,7 @@ Partial Public Class SincronizzaAOL
                                 Next K
                             Else
                                 If nomecolonna(U) = "Occhiale" Then
-                                    For K = 0 To NUMEROMONT - 1 Step 1
+                                    For K = 0 To NUMEROOCCHILI - 1 Step 1
                                         If IDOcchiali(K, 1).ToString = rdr3(U).ToString Then
                                             Quer3 = Quer3 & carat & IDOcchiali(K, 2).ToString.Replace("'", "''") & carat & ","
                                             Exit For
@@ -153,6 +157,7 @@ Partial Public Class SincronizzaAOL
                             End If
                         End If
                     End If
+                    If Quer3.Length = Prima Then Quer3 = Quer3 & "Null,"
                 Next U
                 Quer3 = Quer3 & ")"
                 ' Drops the comma after the last value, so "@v0,@v1,)" becomes "@v0,@v1)".
@@ -162,6 +167,7 @@ Partial Public Class SincronizzaAOL
                     objConnection2.Open()
                 End If
                 Dim queryDef As String = QueryOL & Quer3
+                Dim inserita As Boolean = False
                 ' Any error from the insert is swallowed, and the loop moves on to the next row.
                 Try
                     Dim cmdIns As MySqlCommand = New MySqlCommand(queryDef, objConnection2)
@@ -172,6 +178,7 @@ Partial Public Class SincronizzaAOL
                         cmdIns.Parameters.AddWithValue("@v" & i, valori(i))
                     Next i
                     Dim Ris234 As MySqlDataAdapter = cmdIns.ExecuteScalar
+                    inserita = True
                 Catch eccez As Exception
                 End Try
 
@@ -184,14 +191,18 @@ Partial Public Class SincronizzaAOL
                 End If
 
                 ' The online ID is taken as the highest ID for this shop. It matches the row just
-                ' inserted only if that insert succeeded and no other insert for the same
-                ' NomeLocale came in between.
+                ' inserted only if no other insert for the same NomeLocale came in between; a row
+                ' whose insert failed gets no online ID (0).
                 Dim statoDB6 As String = "Select MAX(ID) From " & NomeTabella & "OL" & IDRete & " WHERE Nomelocale=@NomeLocale"
                 Dim cmd6 As MySqlCommand = New MySqlCommand(statoDB6, objConnection2)
                 cmd6.Parameters.AddWithValue("@NomeLocale", NomeLocale)
                 Dim rdr6 As MySqlDataReader = cmd6.ExecuteReader()
                 rdr6.Read()
-                IDLENTESX(X, 2) = rdr6(0)
+                If inserita Then
+                    IDLENTESX(X, 2) = rdr6(0)
+                Else
+                    IDLENTESX(X, 2) = 0
+                End If
                 rdr6.Close()
 
                 If objConnection2.State = ConnectionState.Open Then
@@ -306,17 +317,21 @@ Partial Public Class SincronizzaAOL
                         carat = ""
                     End If
 
+                    Dim Prima As Integer = Quer3.Length
                     If tipocolonna(U).Replace("String", "Text").Replace("Int32", "Int").Replace("DateTime", "Date") = "Date" Then
-                        Dim datavera As DateTime = rdr3(U)
-                        Quer3 = Quer3 & carat & datavera.Year & "-" & datavera.Month & "-" & datavera.Day & " 00:00:00" & carat & ","
+                        If IsDBNull(rdr3(U)) Then
+                            Quer3 = Quer3 & "Null,"
+                        Else
+                            Dim datavera As DateTime = rdr3(U)
+                            Quer3 = Quer3 & carat & datavera.Year & "-" & datavera.Month & "-" & datavera.Day & " 00:00:00" & carat & ","
+                        End If
                     Else
                         If nomecolonna(U) = "ID" Then
                             ' The local ID is sent as a parameter, followed by Null for the next
                             ' online column.
                             Quer3 = Quer3 & AggiungiValore(valori, rdr3(U)) & ",Null,"
                         Else
-                            ' With no matching customer nothing is appended, so the value count
-                            ' falls short and the insert fails in the Try below.
+                            ' With no matching customer or glasses the value is Null.
                             If nomecolonna(U) = "IDCliente" Or nomecolonna(U) = "IDCLIENTE" Or nomecolonna(U) = "Cliente" Then
                                 For K = 0 To NUMEROCLI - 1 Step 1
                                     If IDCliente(K, 1).ToString = rdr3(U).ToString Then
@@ -340,6 +355,7 @@ Partial Public Class SincronizzaAOL
                             End If
                         End If
                     End If
+                    If Quer3.Length = Prima Then Quer3 = Quer3 & "Null,"
                 Next U
                 Quer3 = Quer3 & ")"
                 Quer3 = Quer3.Replace(",)", ")")
