@@ -250,7 +250,7 @@ Public Class ScriviMail2
         If Not (Me.BackgroundWorker1.IsBusy) Then
             Me.BackgroundWorker1.RunWorkerAsync()
             MsgBox("Inoltro mail..." & vbCr & "Attendere il messaggio di completamento.", vbInformation)
-            Me.Close()
+            Me.Hide()
         Else
             MsgBox("Invio mail già in esecuzione...", vbInformation)
         End If
@@ -269,9 +269,9 @@ Public Class ScriviMail2
         'verifico che sia presente una connessione ad internet.
         ConnessioneInternet()
 
-        ' Only these four state values allow sending. Any other value with a connection reported
-        ' gets the local-network message.
-        If Connessione = True And (StatoInternet = 81 Or StatoInternet = 18 Or StatoInternet = 82 Or StatoInternet = 86) Then
+        ' Sending needs a modem, LAN or proxy connection among the state flags. Any other value
+        ' with a connection reported gets the local-network message.
+        If Connessione = True And (StatoInternet And &H7) <> 0 Then
 
             ' Send has no Catch here. The confirmation box and the Operazioni log row follow only
             ' if it returns without throwing.
@@ -304,8 +304,6 @@ Public Class ScriviMail2
             TextBox2.Text = TextBox2.Text.Replace("''", "'")
 
             If (objConnection.State = ConnectionState.Open) Then objConnection.Close()
-
-            Me.Close()
 
         ElseIf Connessione = True And (StatoInternet <> 81 And StatoInternet <> 18) Then
 
@@ -478,5 +476,12 @@ Public Class ScriviMail2
     ''' </summary>
     Private Sub BackgroundWorker1_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker1.DoWork
         InvioAsync()
+    End Sub
+
+    Private Sub BackgroundWorker1_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
+        If e.Error IsNot Nothing Then
+            MsgBox("Impossibile inoltrare l'e-mail al server." & vbCr & e.Error.Message, 16)
+        End If
+        If Not Me.IsDisposed Then Me.Close()
     End Sub
 End Class
