@@ -219,13 +219,13 @@ Public Class zScriviMail2
 
     Private Sub Button1_Click(sender As System.Object, e As System.EventArgs) Handles Button1.Click
 
-        ' IsBusy keeps a second send from starting while one runs. The form closes right after the
-        ' start; the outcome is reported only by the message boxes in InvioAsync.
+        ' IsBusy keeps a second send from starting while one runs. The form is hidden after the
+        ' notice and closed when the worker completes, which also reports a failed send.
         If BackgroundWorker1.IsBusy <> True Then
 
             BackgroundWorker1.RunWorkerAsync()
             MsgBox("Inoltro mail..." & (Chr(13)) & "Attendere il messaggio di completamento.", MsgBoxStyle.Information)
-            Me.Close()
+            Me.Hide()
         Else
             MsgBox("Invio mail già in esecuzione...", MsgBoxStyle.Information)
         End If
@@ -242,9 +242,9 @@ Public Class zScriviMail2
 
         ConnessioneInternet()
 
-        ' Only these four state values allow sending; any other value with a connection present
-        ' gets the local-network message.
-        If Connessione And (StatoInternet = 81 Or StatoInternet = 18 Or StatoInternet = 82 Or StatoInternet = 86) Then
+        ' Sending needs a modem, LAN or proxy connection among the state flags; any other value
+        ' with a connection present gets the local-network message.
+        If Connessione And (StatoInternet And &H7) <> 0 Then
             invia_messaggio()
             ' Reached only if Send returned without throwing, so the log row is written only after
             ' the server accepted the mail.
@@ -276,8 +276,6 @@ Public Class zScriviMail2
             If objConnection.State = ConnectionState.Open Then
                 objConnection.Close()
             End If
-
-            Me.Close()
 
         ElseIf Connessione And (StatoInternet <> 81 And StatoInternet <> 18) Then
 
@@ -419,5 +417,12 @@ Public Class zScriviMail2
 
     Private Sub BackgroundWorker1_DoWork(sender As System.Object, e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker1.DoWork
         InvioAsync()
+    End Sub
+
+    Private Sub BackgroundWorker1_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
+        If e.Error IsNot Nothing Then
+            MsgBox("Impossibile inoltrare l'e-mail al server." & vbCr & e.Error.Message, MsgBoxStyle.Critical)
+        End If
+        If Not Me.IsDisposed Then Me.Close()
     End Sub
 End Class
