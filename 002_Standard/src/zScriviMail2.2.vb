@@ -211,9 +211,9 @@ Public Class zScriviMail2
             MsgBox("La mail specificata per il mittente" + Chr(13) + "non è conforme al formato degli indirizzi di posta elettronica." + Chr(13) + "Impossibile procedere!", MsgBoxStyle.Exclamation)
         Else
             ConnessioneInternet()
-            ' Only these four exact flag values count as online. Any other combination goes to an
-            ' error message.
-            If Connessione = True And (StatoInternet = 81 Or StatoInternet = 18 Or StatoInternet = 82 Or StatoInternet = 86) Then
+            ' A modem, LAN or proxy connection among the flags counts as online. Any other
+            ' combination goes to an error message.
+            If Connessione = True And (StatoInternet And &H7) <> 0 Then
                 invia_messaggio()
                 MsgBox("L'e-mail è stata inoltrata al server.", MsgBoxStyle.Information)
                 If objConnection.State = ConnectionState.Closed Then
