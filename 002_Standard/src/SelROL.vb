@@ -24,6 +24,7 @@ Public Class SelROL
 
     End Sub
     Private Sub carica()
+        Try
         If objConnection.State = ConnectionState.Closed Then
             objConnection.Open()
         End If
@@ -49,9 +50,13 @@ Public Class SelROL
             End If
             DataReader.Close()
         End If
-        If objConnection.State = ConnectionState.Open Then
-            objConnection.Close()
-        End If
+        Catch ex As Exception
+            MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
+        Finally
+            If objConnection.State = ConnectionState.Open Then
+                objConnection.Close()
+            End If
+        End Try
     End Sub
     Private Sub SelROL_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
         carica()
@@ -63,7 +68,7 @@ Public Class SelROL
     Private Sub connetti()
         Try
             ConnessioneInternet()
-            If Principale.TextBoxInternetCheck.Text = "1" And Connessione = True And (StatoInternet = 81 Or StatoInternet = 18 Or StatoInternet = 82 Or StatoInternet = 86) Then
+            If Principale.TextBoxInternetCheck.Text = "1" And Connessione = True Then
                 Principale.ModuloRicercaOnLine()
                 objConnection2 = New MySqlConnection("Data Source=" & Principale.TextBoxDominioMySql.Text & ";Database=" & Principale.TextBoxDataBaseMySql.Text & ";User=" & Principale.TextBoxUserMySql.Text & ";Password=" & Principale.TextBoxPassMySql.Text & ";Connect Timeout=30;")
                 StringaRete = objConnection2.ConnectionString
@@ -133,6 +138,12 @@ avanti:
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim filename As String = Application.StartupPath & "\Error.log"
             File.AppendAllText(filename, DateTime.Now.Day & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
+            If objConnection2.State = ConnectionState.Open Then
+                objConnection2.Close()
+            End If
+            If objConnection.State = ConnectionState.Open Then
+                objConnection.Close()
+            End If
             Exit Sub
         End Try
         Principale.CercaNellaReteToolStripMenuItem.Enabled = True
@@ -156,7 +167,7 @@ avanti:
         If Principale.TextBoxROL.Text.TrimEnd(" ") <> "" Then
             If BackgroundWorker1.IsBusy <> True Then
                 ConnessioneInternet()
-                If Principale.TextBoxInternetCheck.Text = "1" And Connessione = True And (StatoInternet = 81 Or StatoInternet = 18 Or StatoInternet = 82 Or StatoInternet = 86) Then
+                If Principale.TextBoxInternetCheck.Text = "1" And Connessione = True Then
                     BackgroundWorker1.RunWorkerAsync()
                 End If
             End If
