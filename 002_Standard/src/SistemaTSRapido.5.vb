@@ -207,7 +207,7 @@ Partial Public Class SistemaTSRapido
         conto.Read()
         If conto(0) > 0 Then
             conto.Close()
-            Querystring = "SELECT CampoA1 FROM Table01 WHERE CampoA8='" & NumScontrino & "' And CampoA7<>''"
+            Querystring = "SELECT CampoA7 FROM Table01 WHERE CampoA8='" & NumScontrino & "' And CampoA7<>''"
             Dim BensearchAPI2 As New OleDb.OleDbCommand(Querystring, objConnection)
             Dim conto2 As OleDb.OleDbDataReader = BensearchAPI2.ExecuteReader()
             conto2.Read()
@@ -369,6 +369,7 @@ Partial Public Class SistemaTSRapido
                 RecuperaDettaglioErrore(sProtocollo)
             Else
                 CodER = "XP non supportato"
+                DesER = ""
             End If
 
             If objConnection.State = ConnectionState.Closed Then
@@ -400,6 +401,8 @@ Partial Public Class SistemaTSRapido
         Catch exception As Exception
             MsgBox(exception.Message.ToString(), vbCritical)
             Return 0
+        Finally
+            objws.Abort()
         End Try
 
     End Function
