@@ -26,10 +26,11 @@ Partial Public Class SistemaTSRapido
     Public sTestEndpointPDF As String = Principale.EndPointPDF
 
     Private Sub RecuperaDettaglioErrore(ByVal nroProtocollo As String)
+        Dim WSDettaglioErrori As WsDettaglioErrori.DettaglioErrori730Client = Nothing
 
         Try
             Dim EndPointDettaglioErrori As String = Principale.EndPointDettaglioErrori
-            Dim WSDettaglioErrori As WsDettaglioErrori.DettaglioErrori730Client = New WsDettaglioErrori.DettaglioErrori730Client("DettaglioErrori730Port", EndPointDettaglioErrori)
+            WSDettaglioErrori = New WsDettaglioErrori.DettaglioErrori730Client("DettaglioErrori730Port", EndPointDettaglioErrori)
 
             WSDettaglioErrori.Endpoint.Behaviors.Add(New ClasseBasicAut.BasicAuthenticationBehavior(UsernameP, PasswordP))
             WSDettaglioErrori.ClientCredentials.UserName.UserName = UsernameP
@@ -66,12 +67,11 @@ Partial Public Class SistemaTSRapido
                 File2.Write(data, 0, data.Length)
                 File2.Close()
                 UnZipSystem(Application.StartupPath & "\SistemaTS\Errore-730MEF-prot." & nroProtocollo & ".zip")
-                ' These are cleared only on this path. The general Exception handler below leaves
-                ' them unchanged.
+                ' These are cleared only on this path.
                 CodER = ""
                 DesER = ""
+                Dim intFilenum As Integer = FreeFile()
                 Try
-                    Dim intFilenum As Integer = FreeFile()
                     FileOpen(intFilenum, Application.StartupPath & "\SistemaTS\" & sProtocollo & ".csv", OpenMode.Input)
                     Dim CsvLine As String
                     Dim FieldValues As String()
@@ -82,9 +82,9 @@ Partial Public Class SistemaTSRapido
                         ' indexes 9 and 10 are read. A shorter row throws, and the message lands
                         ' in CodER and DesER.
                         FieldValues = CsvLine.Split(";"c)
-                        ' Once CodER is non-empty, each further row adds a separator first. For
-                        ' example, codes E1 and E2 on consecutive matching rows give "E1 - E2".
-                        If CodER = "" Then
+                        ' Once CodER is non-empty, each further matching row adds a separator first.
+                        ' For example, codes E1 and E2 on two matching rows give "E1 - E2".
+                        If CodER = "" OrElse FieldValues(0) <> CodFiscP Then
                         Else
                             CodER = CodER & " - "
                             DesER = DesER & vbCrLf & "" & vbCrLf & ""
@@ -100,6 +100,7 @@ Partial Public Class SistemaTSRapido
                     FileClose(intFilenum)
 
                 Catch ex As Exception
+                    FileClose(intFilenum)
                     CodER = ex.ToString
                     DesER = ex.Message.ToString
                     MessageBox.Show(ex.ToString, "Messaggio di errore", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -141,8 +142,12 @@ Partial Public Class SistemaTSRapido
             End If
             MessageBox.Show(sMsgErr.ToString, "Messaggio di errore", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Catch ex As Exception
+            CodER = ex.ToString
+            DesER = ex.Message.ToString
             MessageBox.Show(ex.Message, "Messaggio di errore", MessageBoxButtons.OK, MessageBoxIcon.Error)
 
+        Finally
+            If WSDettaglioErrori IsNot Nothing Then WSDettaglioErrori.Abort()
         End Try
     End Sub
 
@@ -206,8 +211,11 @@ Partial Public Class SistemaTSRapido
                 ' Any earlier receipt for the same protocol is overwritten. If the default viewer
                 ' fails to open it, the file stays on disk.
                 Dim File1 As New FileStream(Application.StartupPath & "\SistemaTS\Ric_" & sProtocollo & ".pdf", FileMode.Create)
-                File1.Write(data, 0, data.Length)
-                File1.Close()
+                Try
+                    File1.Write(data, 0, data.Length)
+                Finally
+                    File1.Close()
+                End Try
                 Try
                     Process.Start(Application.StartupPath & "\SistemaTS\Ric_" & sProtocollo & ".pdf")
                 Catch ex As Exception
@@ -219,6 +227,16 @@ Partial Public Class SistemaTSRapido
 
         Catch ex As Exception
             MessageBox.Show(ex.Message)
+        Finally
+            Try
+                If ws.State = System.ServiceModel.CommunicationState.Faulted Then
+                    ws.Abort()
+                Else
+                    ws.Close()
+                End If
+            Catch
+                ws.Abort()
+            End Try
         End Try
 
     End Sub
