@@ -330,12 +330,12 @@ Partial Public Class SistemaTSRapido
             MsgBox("Nella Versione DEMO non è consentito Procedere all'esportazione.", MsgBoxStyle.Information)
         Else
             Me.Cursor = Cursors.WaitCursor
-            Me.FolderBrowserDialog1.ShowDialog()
-            ' An empty path skips the export and the saves, but the form is still reset below.
-            If Not Me.FolderBrowserDialog1.SelectedPath = "" Then
+            ' A cancelled dialog or an empty path skips the export and the saves, but the form is
+            ' still reset below.
+            If Me.FolderBrowserDialog1.ShowDialog() = DialogResult.OK AndAlso Not Me.FolderBrowserDialog1.SelectedPath = "" Then
                 ' The file name is card_operation_receipt_till_date.xml. The "/" of the culture
                 ' date becomes "-" because "/" is not allowed in a Windows file name.
-                System.IO.File.AppendAllText(Me.FolderBrowserDialog1.SelectedPath & "\" & Me.TextBox20.Text & "_" & Operazione & "_" & Me.TextBox23.Text & "_" & Me.TextBox21.Text & "_" & Me.DateTimePicker1.Value.ToString.Substring(0, 10).Replace("/", "-") & ".xml", TestoXML)
+                System.IO.File.WriteAllText(Me.FolderBrowserDialog1.SelectedPath & "\" & Me.TextBox20.Text & "_" & Operazione & "_" & Me.TextBox23.Text & "_" & Me.TextBox21.Text & "_" & Me.DateTimePicker1.Value.ToString.Substring(0, 10).Replace("/", "-") & ".xml", TestoXML)
                 ' Only a first insert saves the sale itself. Every operation type is recorded
                 ' through SalvaOperazione.
                 If Operazione = "I" Then
