@@ -752,8 +752,8 @@ Partial Public Class SistemaTSRapido
 
     End Function
     ''' <summary>
-    ''' Same pattern, matching CampoA8 with a non-empty CampoA7; the value returned is still
-    ''' CampoA1.
+    ''' Same pattern, matching CampoA8 with a non-empty CampoA7; the value returned is
+    ''' CampoA7.
     ''' </summary>
     Public Function PresenzaRicevuta(ByVal NumScontrino As String) As Integer
 
@@ -766,7 +766,7 @@ Partial Public Class SistemaTSRapido
         Reader.Read()
         If Reader(0) > 0 Then
             Reader.Close()
-            Result = ("SELECT CampoA1 FROM Table01 WHERE CampoA8='" & NumScontrino & "' And CampoA7<>''")
+            Result = ("SELECT CampoA7 FROM Table01 WHERE CampoA8='" & NumScontrino & "' And CampoA7<>''")
             Dim Command1 As New OleDbCommand(Result, objConnection)
             Dim Reader2 As OleDbDataReader
             Reader2 = Command1.ExecuteReader
