@@ -26,13 +26,14 @@ Partial Public Class SistemaTSRegistratoreCassa
     Public Function RecuperaDettaglioErroreCassa(ByVal nroProtocollo As String) As String
         'Stampe-730MEF-Errori-prot
         Dim MessaggioErrore As String = ""
+        Dim flusso As WsDettaglioErrori.DettaglioErrori730Client = Nothing
         Try
 
             'Prod
 
             Dim sEndpointDettaglio As String = sTestEndPointDettaglio
 
-            Dim flusso As New WsDettaglioErrori.DettaglioErrori730Client("DettaglioErrori730Port", sEndpointDettaglio)
+            flusso = New WsDettaglioErrori.DettaglioErrori730Client("DettaglioErrori730Port", sEndpointDettaglio)
 
             flusso.Endpoint.Behaviors.Add(New ClasseBasicAut.BasicAuthenticationBehavior(UsernameP, PasswordP))
             flusso.ClientCredentials.UserName.UserName = UsernameP
@@ -64,12 +65,12 @@ Partial Public Class SistemaTSRegistratoreCassa
 
                 UnZipSystem(Application.StartupPath + "\SistemaTS\" & "Errore-730MEF-prot." & nroProtocollo & ".zip")
                 MessaggioErrore = ""
+                Dim ReadFile As Integer = FreeFile()
                 Try
 
 
                     'PROVA LETTURA FILE ERRORI
 
-                    Dim ReadFile As Integer = FreeFile()
 
                     FileOpen(ReadFile, Application.StartupPath + "\SistemaTS\" & nroProtocollo & ".csv", OpenMode.Input)
 
@@ -98,6 +99,7 @@ Partial Public Class SistemaTSRegistratoreCassa
                     Return MessaggioErrore
 
                 Catch ex As Exception
+                    FileClose(ReadFile)
 
                     MessaggioErrore = "Da Richiedere"
 
@@ -120,6 +122,8 @@ Partial Public Class SistemaTSRegistratoreCassa
         Catch ex As Exception
             MessaggioErrore = "Da Richiedere"
 
+        Finally
+            If flusso IsNot Nothing Then flusso.Abort()
         End Try
 
         Return MessaggioErrore
@@ -244,6 +248,8 @@ Partial Public Class SistemaTSRegistratoreCassa
         Catch ex As Exception
 
             Return " "
+        Finally
+            flusso.Abort()
         End Try
 
     End Function
