@@ -263,13 +263,12 @@ Partial Public Class SistemaTSRegistratoreCassa
                 Else
                     '      scarica xml validato
                     Me.Cursor = Cursors.WaitCursor
-                    FolderBrowserDialog1.ShowDialog()
-                    If FolderBrowserDialog1.SelectedPath <> "" Then
+                    If FolderBrowserDialog1.ShowDialog() = DialogResult.OK AndAlso FolderBrowserDialog1.SelectedPath <> "" Then
                         ' The file name is built from protocol, operation, column 6, tax code and
                         ' date. Substring(0, 10) assumes a 10-character short date such as
                         ' dd/MM/yyyy, and "/" is replaced because it cannot appear in a file name.
-                        ' An existing file with the same name is appended to.
-                        File.AppendAllText(FolderBrowserDialog1.SelectedPath & "\" & DataGridView6.Item(8, DataGridView6.CurrentRow.Index).Value & "_" & Operazione & "_" & DataGridView6.Item(6, DataGridView6.CurrentRow.Index).Value & "_" & DataGridView6.Item(1, DataGridView6.CurrentRow.Index).Value & "_" & DateTimePicker4.Value.ToString.Substring(0, 10).Replace("/", "-") & ".xml", TextBox53.Text)
+                        ' An existing file with the same name is overwritten.
+                        File.WriteAllText(FolderBrowserDialog1.SelectedPath & "\" & DataGridView6.Item(8, DataGridView6.CurrentRow.Index).Value & "_" & Operazione & "_" & DataGridView6.Item(6, DataGridView6.CurrentRow.Index).Value & "_" & DataGridView6.Item(1, DataGridView6.CurrentRow.Index).Value & "_" & DateTimePicker4.Value.ToString.Substring(0, 10).Replace("/", "-") & ".xml", TextBox53.Text)
                         MsgBox("File Esportato.", MsgBoxStyle.Information)
                     End If
                 End If
@@ -380,8 +379,11 @@ Partial Public Class SistemaTSRegistratoreCassa
                 ArrayDpf = Risultato.esitiPositivi.dettagliEsito.pdf
                 '      salva pdf
                 Fs = New FileStream(Application.StartupPath & "\SistemaTS\" & "Ric_" & TextBox54.Text & ".pdf", FileMode.Create)
-                Fs.Write(ArrayDpf, 0, ArrayDpf.Length)
-                Fs.Close()
+                Try
+                    Fs.Write(ArrayDpf, 0, ArrayDpf.Length)
+                Finally
+                    Fs.Close()
+                End Try
                 '      apre file
                 Try
                     System.Diagnostics.Process.Start(Application.StartupPath & "\SistemaTS\" & "Ric_" & TextBox54.Text & ".pdf")
@@ -393,6 +395,16 @@ Partial Public Class SistemaTSRegistratoreCassa
             End If
         Catch ex As Exception
             MessageBox.Show(ex.Message)
+        Finally
+            Try
+                If client.State = System.ServiceModel.CommunicationState.Faulted Then
+                    client.Abort()
+                Else
+                    client.Close()
+                End If
+            Catch
+                client.Abort()
+            End Try
         End Try
     End Sub
 
