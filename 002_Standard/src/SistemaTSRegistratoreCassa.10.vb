@@ -541,11 +541,8 @@ Partial Public Class SistemaTSRegistratoreCassa
         Protocollo = ""
         Esito = ""
 
-        FolderBrowserDialog2.ShowDialog()
-
-
         'inizio il check che ho selezionato una cartella invece di annullare la finestra di dialogo che mi restituisce come risultato nessuna cartella selezionata
-        If System.IO.Directory.Exists(FolderBrowserDialog2.SelectedPath) Then
+        If FolderBrowserDialog2.ShowDialog() = DialogResult.OK AndAlso System.IO.Directory.Exists(FolderBrowserDialog2.SelectedPath) Then
 
 
             ' Grid columns 1 to 9 are written; column 0 is not exported.
