@@ -77,8 +77,11 @@ Partial Public Class SistemaTSRegistratoreCassa
                     Dim buffer() As Byte = response.esitiPositivi.dettagliEsito.pdf
                     Dim writer As New FileStream(Cartella & "\" & "Esito_" & ProtocolloM & ".pdf", FileMode.Create)
 
-                    writer.Write(buffer, 0, buffer.Length)
-                    writer.Close()
+                    Try
+                        writer.Write(buffer, 0, buffer.Length)
+                    Finally
+                        writer.Close()
+                    End Try
 
                 End If
 
@@ -88,6 +91,16 @@ Partial Public Class SistemaTSRegistratoreCassa
 
         Catch ex As Exception
             MessageBox.Show(ex.Message)
+        Finally
+            Try
+                If wsRicevutaPdf730Client.State = System.ServiceModel.CommunicationState.Faulted Then
+                    wsRicevutaPdf730Client.Abort()
+                Else
+                    wsRicevutaPdf730Client.Close()
+                End If
+            Catch
+                wsRicevutaPdf730Client.Abort()
+            End Try
         End Try
 
 
