@@ -214,8 +214,7 @@ Partial Public Class SistemaTSRegistratoreCassa
             MsgBox("Elenco Vuoto!", MsgBoxStyle.Exclamation)
             Exit Sub
         End If
-        FolderBrowserDialog1.ShowDialog()
-        If Not Directory.Exists(FolderBrowserDialog1.SelectedPath) Then Exit Sub
+        If FolderBrowserDialog1.ShowDialog() <> DialogResult.OK OrElse Not Directory.Exists(FolderBrowserDialog1.SelectedPath) Then Exit Sub
         PDFpronti = 0
         PDFnonpronti = 0
         ProgressBar7.Maximum = DataGridView6.RowCount
