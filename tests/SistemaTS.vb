@@ -84,6 +84,33 @@ Public Class SistemaTS
         StringAssert.Contains("Protocollo: " & protocollo, File.ReadAllText(pdf))
     End Sub
 
+    ' A refund (RIMBORSO) of receipt 15, which stands on fiscal receipt 5, one line of 20.00, saved as
+    ' the delegate's export saves it once past the demo check: the refund row names fiscal receipt 5.
+    <Test>
+    Public Sub InoltroRimborsoDiUnoScontrinoSuRicevutaFiscale()
+        PreparaServizio()
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Accedi(messaggi)
+        Dim tessera As Timer = RispondiDialoghi()
+        Try
+            Sqlite("Database.mdb", Proprietario)
+            Sqlite("Database.mdb", "INSERT INTO Table01 (CampoA7,CampoA8) VALUES ('5','15')")
+            Dim rapido As Form = ApriInoltro(principale, "16")
+            CType(Casella(rapido, "RadioButton4"), RadioButton).Checked = True ' RIMBORSO
+            Casella(rapido, "TextBox9").Text = "2"
+            Casella(rapido, "TextBox11").Text = "15"
+            Riga(rapido, "Occhiali da vista", 1, 20D)
+            CType(Casella(rapido, "Button10"), Button).PerformClick() ' ESPORTA FILE XML PER DELEGATO
+            Assert.AreEqual("Nella Versione DEMO non è consentito Procedere all'esportazione.", messaggi.Last())
+            Esegui(rapido, "SalvaOperazione", 99)
+        Finally
+            tessera.Stop()
+            Esci(principale)
+        End Try
+        Assert.AreEqual("R|Scontrino", Sqlite("Database.mdb", "SELECT TipoDiOperazione,TipoDocumento FROM SistemaTSGestione"))
+        Assert.AreEqual("5|RicevutaFiscale|2|15", Sqlite("Database.mdb", "SELECT IDDocRimborso,TipoDocRimborso,NumCassaRimborso,NumDocRimborso FROM SistemaTSRimborso"))
+    End Sub
+
     <Test>
     Public Sub GestioneTrasmissioneDatiElencaCorreggeEsportaERitiraIPdf()
         Dim servizio As Process = AvviaServizio()
@@ -533,16 +560,23 @@ Public Class SistemaTS
         Next
     End Sub
 
-    ' The Sistema TS stand-in started on https://localhost:8730, its archive empty, with the key pair
-    ' that "setup" makes; SanitelCF.cer is put in the program's folder, as the program downloads it.
+    ' The Sistema TS stand-in started on https://localhost:8730, its archive empty, as PreparaServizio
+    ' leaves it.
     Private Function AvviaServizio() As Process
+        Dim cartella As String = PreparaServizio()
+        Dim servizio As Process = Process.Start(New ProcessStartInfo("mono", String.Format("""{0}"" ""{1}"" 8730 ""{2}""", Path.Combine(Application.StartupPath, "SistemaTS.exe"), Path.Combine(cartella, "archivio"), Path.Combine(cartella, "sistemats.pfx"))) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        servizio.StandardOutput.ReadLine() ' listening
+        Return servizio
+    End Function
+
+    ' The stand-in's folder, with the key pair that "setup" makes and an empty archive; SanitelCF.cer
+    ' is put in the program's folder, as the program downloads it.
+    Private Function PreparaServizio() As String
         Dim cartella As String = Path.Combine(Application.StartupPath, "SistemaTSServizio")
         EseguiStub("SistemaTS", "setup", """" & cartella & """")
         If Directory.Exists(Path.Combine(cartella, "archivio")) Then Directory.Delete(Path.Combine(cartella, "archivio"), True)
         File.Copy(Path.Combine(cartella, "SanitelCF.cer"), Path.Combine(Application.StartupPath, "SanitelCF.cer"), True)
-        Dim servizio As Process = Process.Start(New ProcessStartInfo("mono", String.Format("""{0}"" ""{1}"" 8730 ""{2}""", Path.Combine(Application.StartupPath, "SistemaTS.exe"), Path.Combine(cartella, "archivio"), Path.Combine(cartella, "sistemats.pfx"))) With {.UseShellExecute = False, .RedirectStandardOutput = True})
-        servizio.StandardOutput.ReadLine() ' listening
-        Return servizio
+        Return cartella
     End Function
 
     ' The health card that the card reader types when the program asks for it.
