@@ -138,7 +138,7 @@ Public Class Listini
         Dim sSQL
         ConnessioneInternet()
 
-        If Connessione = True And (StatoInternet = 81 Or StatoInternet = 18 Or StatoInternet = 82 Or StatoInternet = 86) Then
+        If Connessione = True And (StatoInternet And &H7) <> 0 Then
             Dim Prima As Date = Date.Now
             download()
             If System.IO.File.Exists(Application.StartupPath & "\Upgrade.mdb") Then
