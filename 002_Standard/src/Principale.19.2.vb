@@ -155,7 +155,7 @@ Partial Public Class Principale
     Private Sub AssistenzaRemota()
         Dim objConnection As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & TextBox5.Text & ";Persist Security Info=False")
         ConnessioneInternet()
-        If Connessione And (StatoInternet = 81 Or StatoInternet = 18 Or StatoInternet = 82 Or StatoInternet = 86) Then
+        If Connessione And (StatoInternet And &H7) <> 0 Then
 
             Dim myStringWebResource As String = "http://www.vendor.example/public/Software/Assistenza.txt"
             Dim myWebClient As New WebClient()
@@ -183,7 +183,7 @@ Partial Public Class Principale
     End Sub
     Private Sub AggiornaNumeriTelefonici()
         ConnessioneInternet()
-        If Connessione And (StatoInternet = 81 Or StatoInternet = 18 Or StatoInternet = 82 Or StatoInternet = 86) Then
+        If Connessione And (StatoInternet And &H7) <> 0 Then
 
             Dim myStringWebResource As String = "http://www.vendor.example/public/Software/Contatti.txt"
             Dim myWebClient As New WebClient()
@@ -321,7 +321,7 @@ Partial Public Class Principale
 
     Private Sub Supervisor()
         ConnessioneInternet()
-        If Connessione And (StatoInternet = 81 Or StatoInternet = 18 Or StatoInternet = 82 Or StatoInternet = 86) Then
+        If Connessione And (StatoInternet And &H7) <> 0 Then
             Try
                 Dim Postazione As String
                 Dim strSQL1 As String
@@ -553,7 +553,7 @@ Partial Public Class Principale
     Private Sub AggiornamentoPerCAP()
         If Not IO.File.Exists(Application.StartupPath & "\DBCAP.mdb") Then
             ConnessioneInternet()
-            If Connessione And (StatoInternet = 81 Or StatoInternet = 18 Or StatoInternet = 82 Or StatoInternet = 86) Then
+            If Connessione And (StatoInternet And &H7) <> 0 Then
                 If Not (BackgroundWorker8.IsBusy) Then
                     BackgroundWorker8.RunWorkerAsync()
                 Else
