@@ -24,7 +24,7 @@ Partial Public Class Principale
 
                 ConnessioneInternet()
 
-                If Connessione = True And (StatoInternet = 81 Or StatoInternet = 18 Or StatoInternet = 82 Or StatoInternet = 86) Then
+                If Connessione = True And (StatoInternet And &H7) <> 0 Then
                     Dim again2 As Boolean = BackgroundWorker1.IsBusy
                     If again2 = True Then
                     Else
@@ -252,7 +252,7 @@ errh:
 
             ConnessioneInternet()
 
-            If Connessione = True And (StatoInternet = 81 Or StatoInternet = 18 Or StatoInternet = 82 Or StatoInternet = 86) Then
+            If Connessione = True And (StatoInternet And &H7) <> 0 Then
                 Dim again2 As Boolean = BackgroundWorker2.IsBusy
                 If again2 = True Then
                 Else
