@@ -225,9 +225,9 @@ Partial Public Class Principale
 
             If File.Exists(Application.StartupPath & "\Sms_Pub.exe") = False Then
                 ConnessioneInternet()
-                ' A download starts only when Connessione is True and StatoInternet is one of the
-                ' four listed values; both are read right after ConnessioneInternet is called.
-                If Connessione = True And (StatoInternet = 81 Or StatoInternet = 18 Or StatoInternet = 82 Or StatoInternet = 86) Then
+                ' A download starts only when Connessione is True and StatoInternet has a modem,
+                ' LAN or proxy flag; both are read right after ConnessioneInternet is called.
+                If Connessione = True And (StatoInternet And &H7) <> 0 Then
                     downloadSMS1()
                 ElseIf TextBoxSMS.Text = "1" Then
                     MsgBox("ATTENZIONE!!!" & vbCr & _
@@ -241,7 +241,7 @@ Partial Public Class Principale
 
             If File.Exists(Application.StartupPath & "\Sms_Pub.exe.config") = False Then
                 ConnessioneInternet()
-                If Connessione = True And (StatoInternet = 81 Or StatoInternet = 18 Or StatoInternet = 82 Or StatoInternet = 86) Then
+                If Connessione = True And (StatoInternet And &H7) <> 0 Then
                     downloadSMS2()
                 ElseIf TextBoxSMS.Text = "1" Then
                     MsgBox("ATTENZIONE!!!" & vbCr & _
@@ -255,7 +255,7 @@ Partial Public Class Principale
 
             If File.Exists(Application.StartupPath & "\Dati_SMS.mdb") = False Then
                 ConnessioneInternet()
-                If Connessione = True And (StatoInternet = 81 Or StatoInternet = 18 Or StatoInternet = 82 Or StatoInternet = 86) Then
+                If Connessione = True And (StatoInternet And &H7) <> 0 Then
                     downloadSMS3()
                 ElseIf TextBoxSMS.Text = "1" Then
                     MsgBox("ATTENZIONE!!!" & vbCr & _
@@ -284,7 +284,7 @@ Partial Public Class Principale
 
             If File.Exists(Application.StartupPath & "\Sms_Pub.exe") = False Then
                 ConnessioneInternet()
-                If Connessione = True And (StatoInternet = 81 Or StatoInternet = 18 Or StatoInternet = 82 Or StatoInternet = 86) Then
+                If Connessione = True And (StatoInternet And &H7) <> 0 Then
                     ' RunWorkerAsync throws InvalidOperationException on a busy worker, so a
                     ' repeated call during a download simply skips starting it.
                     If BackgroundWorker4.IsBusy <> True Then
@@ -303,7 +303,7 @@ Partial Public Class Principale
 
             If File.Exists(Application.StartupPath & "\Sms_Pub.exe.config") = False Then
                 ConnessioneInternet()
-                If Connessione = True And (StatoInternet = 81 Or StatoInternet = 18 Or StatoInternet = 82 Or StatoInternet = 86) Then
+                If Connessione = True And (StatoInternet And &H7) <> 0 Then
                     If BackgroundWorker5.IsBusy <> True Then
                         ' Start the asynchronous operation.
                         BackgroundWorker5.RunWorkerAsync()
@@ -320,7 +320,7 @@ Partial Public Class Principale
 
             If File.Exists(Application.StartupPath & "\Dati_SMS.mdb") = False Then
                 ConnessioneInternet()
-                If Connessione = True And (StatoInternet = 81 Or StatoInternet = 18 Or StatoInternet = 82 Or StatoInternet = 86) Then
+                If Connessione = True And (StatoInternet And &H7) <> 0 Then
                     If BackgroundWorker6.IsBusy <> True Then
                         ' Start the asynchronous operation.
                         BackgroundWorker6.RunWorkerAsync()
