@@ -57,9 +57,9 @@ Partial Public Class Principale
 
                 Call ConnessioneInternet()
                 ' Invoice entry continues only when InternetCheck is 1, Connessione is True and
-                ' StatoInternet is 81, 18, 82 or 86. Any other combination shows the no-connection
+                ' StatoInternet has a modem, LAN or proxy flag. Any other state shows the no-connection
                 ' message.
-                If InternetCheck = 1 And Connessione = True And (StatoInternet = 81 Or StatoInternet = 18 Or StatoInternet = 82 Or StatoInternet = 86) Then
+                If InternetCheck = 1 And Connessione = True And (StatoInternet And &H7) <> 0 Then
                     ' This must run before the lock test, because it loads BloccoFatture from the
                     ' Blocco column. If the circuit has no row, BloccoFatture is not refreshed and
                     ' keeps its earlier value.
