@@ -16,10 +16,10 @@ Partial Public Class Principale
         If TextBoxFOL.Text = "1" Then
             Try
                 ConnessioneInternet()
-                ' Only these StatoInternet codes count as connected, and ConnessioneInternet just
+                ' A modem, LAN or proxy flag in StatoInternet counts as connected, and ConnessioneInternet just
                 ' above must run first because it refreshes InternetCheck, Connessione and
                 ' StatoInternet.
-                If InternetCheck = 1 And Connessione = True And (StatoInternet = 81 Or StatoInternet = 18 Or StatoInternet = 82 Or StatoInternet = 86) Then
+                If InternetCheck = 1 And Connessione = True And (StatoInternet And &H7) <> 0 Then
                     ControlloNMaxFatture()
                     ' The invoice lock is free when BloccoFatture is 0, or already ours when it
                     ' equals this terminal's number. Int() throws on non-numeric text, and that
@@ -90,7 +90,7 @@ Partial Public Class Principale
         If TextBoxFOL.Text = "1" Then
             Try
                 ConnessioneInternet()
-                If InternetCheck = 1 And Connessione = True And (StatoInternet = 81 Or StatoInternet = 18 Or StatoInternet = 82 Or StatoInternet = 86) Then
+                If InternetCheck = 1 And Connessione = True And (StatoInternet And &H7) <> 0 Then
                     ControlloNMaxFatture()
                     If BloccoFatture = 0 Or BloccoFatture = Int(TextBoxNegozioFatture.Text) Then
                         BloccaFatture()
@@ -143,7 +143,7 @@ Partial Public Class Principale
         If TextBoxFOL.Text = "1" Then
             Try
                 ConnessioneInternet()
-                If InternetCheck = 1 And Connessione = True And (StatoInternet = 81 Or StatoInternet = 18 Or StatoInternet = 82 Or StatoInternet = 86) Then
+                If InternetCheck = 1 And Connessione = True And (StatoInternet And &H7) <> 0 Then
                     ControlloNMaxFatture()
                     If BloccoFatture = 0 Or BloccoFatture = Int(TextBoxNegozioFatture.Text) Then
                         BloccaFatture()
