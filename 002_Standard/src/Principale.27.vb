@@ -353,7 +353,7 @@ Partial Public Class Principale
 
         ConnessioneInternet()
 
-        If Connessione = True And (StatoInternet = 81 Or StatoInternet = 18 Or StatoInternet = 82 Or StatoInternet = 86) Then
+        If Connessione = True And (StatoInternet And &H7) <> 0 Then
 
             Dim address2 As String = "http://www.software-updates.example/public/Software/Assistenza.txt"
             Dim client As Net.WebClient = New Net.WebClient
@@ -399,7 +399,7 @@ Partial Public Class Principale
     Private Sub AggiornaNumeriTelefonici()
 
         ConnessioneInternet()
-        If Connessione = True And (StatoInternet = 81 Or StatoInternet = 18 Or StatoInternet = 82 Or StatoInternet = 86) Then
+        If Connessione = True And (StatoInternet And &H7) <> 0 Then
 
             Dim address3 As String = "http://www.software-updates.example/public/Software/Contatti.txt"
             Dim client As Net.WebClient = New Net.WebClient
@@ -584,7 +584,7 @@ Partial Public Class Principale
 
         ConnessioneInternet()
 
-        If Connessione = True And (StatoInternet = 81 Or StatoInternet = 18 Or StatoInternet = 82 Or StatoInternet = 86) Then
+        If Connessione = True And (StatoInternet And &H7) <> 0 Then
 
             Try
 
