@@ -155,7 +155,7 @@ Partial Public Class Principale
         If Not System.IO.File.Exists(dbUbicazione) Then
             ConnessioneInternet()
 
-            If Connessione And (StatoInternet = 81 Or StatoInternet = 18 Or StatoInternet = 82 Or StatoInternet = 86) Then
+            If Connessione And (StatoInternet And &H7) <> 0 Then
                 If Not BackgroundWorker8.IsBusy Then
                     BackgroundWorker8.RunWorkerAsync()
                 End If
@@ -176,7 +176,7 @@ Partial Public Class Principale
 
             If NumeroVagg < Int(split(0).ToString) Then
                 ConnessioneInternet()
-                If Connessione And (StatoInternet = 81 Or StatoInternet = 18 Or StatoInternet = 82 Or StatoInternet = 86) Then
+                If Connessione And (StatoInternet And &H7) <> 0 Then
                     If Not BackgroundWorker1.IsBusy Then
                         BackgroundWorker1.RunWorkerAsync()
                         MODVaggDB(Int(split(0).ToString)) 'Aggiornare NumeroVagg in database
@@ -428,7 +428,7 @@ fineprocedura:
         If Not System.IO.File.Exists(Application.StartupPath & "\LorviTia.exe") Or Not System.IO.File.Exists(Application.StartupPath & "\LorviTia4.txt") Then
             ConnessioneInternet()
 
-            If Connessione And (StatoInternet = 81 Or StatoInternet = 18 Or StatoInternet = 82 Or StatoInternet = 86) Then
+            If Connessione And (StatoInternet And &H7) <> 0 Then
                 If Not BackgroundWorker2.IsBusy Then
                     BackgroundWorker2.RunWorkerAsync()
                 End If
