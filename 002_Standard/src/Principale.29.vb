@@ -627,10 +627,10 @@ Partial Public Class Principale
         Try
             If Not File.Exists(Application.StartupPath + "\Sms_Pub.exe") Then
                 ConnessioneInternet()
-                ' Only these four StatoInternet codes set by ConnessioneInternet count as usable,
-                ' and any other code is treated as offline. And/Or do not short-circuit, which is
+                ' A modem, LAN or proxy flag in the StatoInternet set by ConnessioneInternet counts
+                ' as usable, and any other state is treated as offline. And/Or do not short-circuit, which is
                 ' harmless here because both sides are plain field reads.
-                If Connessione = True And (StatoInternet = 81 Or StatoInternet = 18 Or StatoInternet = 82 Or StatoInternet = 86) Then
+                If Connessione = True And (StatoInternet And &H7) <> 0 Then
                     downloadSMS1()
 
                 Else
@@ -645,7 +645,7 @@ Partial Public Class Principale
             End If
             If Not File.Exists(Application.StartupPath + "\Sms_Pub.exe.config") Then
                 ConnessioneInternet()
-                If Connessione = True And (StatoInternet = 81 Or StatoInternet = 18 Or StatoInternet = 82 Or StatoInternet = 86) Then
+                If Connessione = True And (StatoInternet And &H7) <> 0 Then
                     downloadSMS2()
 
                 Else
@@ -658,7 +658,7 @@ Partial Public Class Principale
             End If
             If Not File.Exists(Application.StartupPath + "\Dati_SMS.mdb") Then
                 ConnessioneInternet()
-                If Connessione = True And (StatoInternet = 81 Or StatoInternet = 18 Or StatoInternet = 82 Or StatoInternet = 86) Then
+                If Connessione = True And (StatoInternet And &H7) <> 0 Then
                     downloadSMS3()
                 Else
                     If TextBoxSMS.Text = "1" Then
@@ -679,7 +679,7 @@ Partial Public Class Principale
         Try
             If Not File.Exists(Application.StartupPath + "\Sms_Pub.exe") Then
                 ConnessioneInternet()
-                If Connessione = True And (StatoInternet = 81 Or StatoInternet = 18 Or StatoInternet = 82 Or StatoInternet = 86) Then
+                If Connessione = True And (StatoInternet And &H7) <> 0 Then
                     ' RunWorkerAsync throws if the worker is already running, so a repeat call
                     ' while a download is in progress skips the start.
                     If Not BackgroundWorker4.IsBusy Then
@@ -694,7 +694,7 @@ Partial Public Class Principale
             End If
             If Not File.Exists(Application.StartupPath + "\Sms_Pub.exe.config") Then
                 ConnessioneInternet()
-                If Connessione = True And (StatoInternet = 81 Or StatoInternet = 18 Or StatoInternet = 82 Or StatoInternet = 86) Then
+                If Connessione = True And (StatoInternet And &H7) <> 0 Then
                     If Not BackgroundWorker5.IsBusy Then
                         BackgroundWorker5.RunWorkerAsync()
                     End If
@@ -708,7 +708,7 @@ Partial Public Class Principale
             End If
             If Not File.Exists(Application.StartupPath + "\Dati_SMS.mdb") Then
                 ConnessioneInternet()
-                If Connessione = True And (StatoInternet = 81 Or StatoInternet = 18 Or StatoInternet = 82 Or StatoInternet = 86) Then
+                If Connessione = True And (StatoInternet And &H7) <> 0 Then
                     If Not BackgroundWorker6.IsBusy Then
                         BackgroundWorker6.RunWorkerAsync()
                     End If
