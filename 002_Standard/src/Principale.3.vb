@@ -26,7 +26,7 @@ Partial Public Class Principale
 
         Else
             ConnessioneInternet()
-            If Connessione = True And (StatoInternet = 81 Or StatoInternet = 18 Or StatoInternet = 82 Or StatoInternet = 86) Then
+            If Connessione = True And (StatoInternet And &H7) <> 0 Then
                 If Not BackgroundWorker3.IsBusy Then
                     BackgroundWorker3.RunWorkerAsync()
                 End If
