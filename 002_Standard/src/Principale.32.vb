@@ -23,9 +23,9 @@ Partial Public Class Principale
             Try
                 ConnessioneInternet()
                 ' VB's And does not short-circuit, so all three conditions are always evaluated.
-                ' StatoInternet must equal one of these four exact values; any other value,
+                ' StatoInternet must have a modem, LAN or proxy flag; any other value,
                 ' including 0, counts as no connection.
-                If InternetCheck = 1 And Connessione = True And (StatoInternet = 81 Or StatoInternet = 18 Or StatoInternet = 82 Or StatoInternet = 86) Then
+                If InternetCheck = 1 And Connessione = True And (StatoInternet And &H7) <> 0 Then
                     ControlloNMaxFatture()
                     ' A lock value of 0, or this terminal's own number, lets the lock be taken (or
                     ' taken again). Any other value is the terminal holding it. A non-numeric
@@ -96,7 +96,7 @@ Partial Public Class Principale
         If TextBoxFOL.Text = "1" Then
             Try
                 ConnessioneInternet()
-                If InternetCheck = 1 And Connessione = True And (StatoInternet = 81 Or StatoInternet = 18 Or StatoInternet = 82 Or StatoInternet = 86) Then
+                If InternetCheck = 1 And Connessione = True And (StatoInternet And &H7) <> 0 Then
                     ControlloNMaxFatture()
                     If BloccoFatture = 0 Or BloccoFatture = Int(TextBoxNegozioFatture.Text) Then
                         BloccaFatture()
@@ -150,7 +150,7 @@ Partial Public Class Principale
         If TextBoxFOL.Text = "1" Then
             Try
                 ConnessioneInternet()
-                If InternetCheck = 1 And Connessione = True And (StatoInternet = 81 Or StatoInternet = 18 Or StatoInternet = 82 Or StatoInternet = 86) Then
+                If InternetCheck = 1 And Connessione = True And (StatoInternet And &H7) <> 0 Then
                     ControlloNMaxFatture()
                     If BloccoFatture = 0 Or BloccoFatture = Int(TextBoxNegozioFatture.Text) Then
                         BloccaFatture()
