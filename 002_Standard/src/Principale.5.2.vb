@@ -58,7 +58,7 @@ Partial Public Class Principale
         Else
             ConnessioneInternet()
 
-            If Connessione = True And (StatoInternet = 81 Or StatoInternet = 18 Or StatoInternet = 82 Or StatoInternet = 86) Then
+            If Connessione = True And (StatoInternet And &H7) <> 0 Then
                 If BackgroundWorker7.IsBusy <> True Then
                     ' Start the asynchronous operation.
                     BackgroundWorker7.RunWorkerAsync()
@@ -532,7 +532,7 @@ Partial Public Class Principale
 
             ConnessioneInternet()
 
-            If Connessione = True And (StatoInternet = 81 Or StatoInternet = 18 Or StatoInternet = 82 Or StatoInternet = 86) Then
+            If Connessione = True And (StatoInternet And &H7) <> 0 Then
                 If objConnection0.State = ConnectionState.Closed Then
                     objConnection0.Open()
                 End If
