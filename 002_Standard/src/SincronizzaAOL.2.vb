@@ -142,10 +142,10 @@ Partial Public Class SincronizzaAOL
         If Me.BackgroundWorker1.IsBusy <> True Then
             ConnessioneInternet()
             ' Sync starts only when Principale.TextBoxInternetCheck holds "1", the API call
-            ' returned True and the reported state is one of the four listed values. Any other
+            ' returned True and the reported state has a modem, LAN or proxy flag. Any other
             ' state counts as offline and closes the form. VB "And" evaluates every operand, so
             ' all three tests always run.
-            If Principale.TextBoxInternetCheck.Text = "1" And Connessione = True And (StatoInternet = 81 Or StatoInternet = 18 Or StatoInternet = 82 Or StatoInternet = 86) Then
+            If Principale.TextBoxInternetCheck.Text = "1" And Connessione = True And (StatoInternet And &H7) <> 0 Then
                 ' Start the asynchronous operation.
                 MsgBox("Sincronizzazione Avviata")
                 Me.BackgroundWorker1.RunWorkerAsync()
