@@ -374,7 +374,7 @@ Errore:
 
             If ModuloROL = 1 Then
                 Call ConnessioneInternet()
-                If Connessione = True And (StatoInternet = 81 Or StatoInternet = 18 Or StatoInternet = 82 Or StatoInternet = 86) Then
+                If Connessione = True And (StatoInternet And &H7) <> 0 Then
                     If IDRete <> "" Then ' carica merce sul server
                         Call sincronizza()
                     End If
