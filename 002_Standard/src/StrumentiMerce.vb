@@ -905,9 +905,9 @@ Public Class StrumentiMerce
         If ModuloROL = 1 Then
             ConnessioneInternet()
             ' Online deletion needs all three conditions: the check flag in Principale set to "1",
-            ' a True result from InternetGetConnectedState, and a flag value equal to one of the
-            ' four listed. Any other flag value takes the offline branch.
-            If Principale.TextBoxInternetCheck.Text = "1" And Connessione = True And (StatoInternet = 81 Or StatoInternet = 18 Or StatoInternet = 82 Or StatoInternet = 86) Then
+            ' a True result from InternetGetConnectedState, and a modem, LAN or proxy flag in
+            ' the state. Any other flag value takes the offline branch.
+            If Principale.TextBoxInternetCheck.Text = "1" And Connessione = True And (StatoInternet And &H7) <> 0 Then
                 'SINCRONIZZARE
                 If IDRete <> "" Then
                     sincronizza(BARCOD)
