@@ -200,9 +200,9 @@ Partial Public Class ecommerce
         If ModuloROL = 1 Then
             ConnessioneInternet()
             ' The online sync needs all of the following: ModuloROL is 1, the main form's check
-            ' box text is "1", the API reports a connection, and the state flags equal one of the
-            ' four listed values. Any other flag combination counts as offline.
-            If Principale.TextBoxInternetCheck.Text = "1" And Connessione = True And (StatoInternet = 81 Or StatoInternet = 18 Or StatoInternet = 82 Or StatoInternet = 86) Then
+            ' box text is "1", the API reports a connection, and the state flags hold a modem,
+            ' LAN or proxy flag. Any other flag combination counts as offline.
+            If Principale.TextBoxInternetCheck.Text = "1" And Connessione = True And (StatoInternet And &H7) <> 0 Then
 
 
                 ' An empty IDRete skips the online sync without any message.
@@ -328,7 +328,7 @@ FINE:
 
         If ModuloROL = 1 Then
             ConnessioneInternet()
-            If Principale.TextBoxInternetCheck.Text = "1" And Connessione = True And (StatoInternet = 81 Or StatoInternet = 18 Or StatoInternet = 82 Or StatoInternet = 86) Then
+            If Principale.TextBoxInternetCheck.Text = "1" And Connessione = True And (StatoInternet And &H7) <> 0 Then
 
 
                 If IDRete <> "" Then
