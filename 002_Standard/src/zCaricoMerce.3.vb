@@ -142,7 +142,7 @@ Err_gestione:
         ' this point.
         If ModuloROL = 1 Then
             Call ConnessioneInternet()
-            If Connessione = True And (StatoInternet = 81 Or StatoInternet = 18 Or StatoInternet = 82 Or StatoInternet = 86) Then
+            If Connessione = True And (StatoInternet And &H7) <> 0 Then
                 ' With an empty IDRete the sync is skipped with no message.
                 If IDRete <> "" Then
                     sincronizza()
