@@ -429,9 +429,8 @@ ErroreImpiegato:
         If ModuloROL = 1 Then
             Call ConnessioneInternet()
 
-            ' The state is compared as a whole value, not as bit flags, so only these exact
-            ' combinations count as online.
-            If Connessione = True And (StatoInternet = 81 Or StatoInternet = 18 Or StatoInternet = 82 Or StatoInternet = 86) Then
+            ' A modem, LAN or proxy flag in the state counts as online.
+            If Connessione = True And (StatoInternet And &H7) <> 0 Then
                 ' IDRete names the remote table, so without it there is nothing to update.
                 If IDRete <> "" Then
                     Call sincronizza()
