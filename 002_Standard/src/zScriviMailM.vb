@@ -103,9 +103,9 @@ Public Class zScriviMailM
                 Exit Sub
             End If
             ConnessioneInternet()
-            ' Only these four state values count as online. Any other value, or a false return,
+            ' A modem, LAN or proxy flag in the state counts as online. Any other value, or a false return,
             ' leads to the error messages below.
-            If Connessione = True And (StatoInternet = &H51 Or StatoInternet = 18 Or StatoInternet = &H52 Or StatoInternet = &H56) Then
+            If Connessione = True And (StatoInternet And &H7) <> 0 Then
                 If CheckBox2.Checked = True Then
                     Tipo = "Clienti "
                     ' Each category opens and closes the connection itself, so the blocks work in
