@@ -495,7 +495,7 @@ Vedi:
         'inserimento nella tabella dati internet del movimento e sincronizzazione delle quantita
         If ModuloROL = 1 Then
             ConnessioneInternet()
-            If (Connessione = True And (StatoInternet = 81 Or StatoInternet = 18 Or StatoInternet = 82 Or StatoInternet = 86)) Then
+            If (Connessione = True And (StatoInternet And &H7) <> 0) Then
                 If IDRete <> "" Then
                     sincronizza()
                 End If
