@@ -118,7 +118,7 @@ Partial Public Class zRevOrdinazione
         Dim Incr As Object = ReaderDATI.Item(0)
         ReaderDATI.Close()
         ' The letterhead is copied only when DatiOrdinazione holds exactly one row. With zero or
-        ' several rows, the update below writes the empty strings into the letterhead fields.
+        ' several rows, the order's letterhead below is left as it was.
         If Incr = 1 Then
             sSelect = "SELECT * FROM DatiOrdinazione"
             Dim ComandoOFF As New MySqlCommand(sSelect, objConnection)
@@ -163,7 +163,8 @@ Partial Public Class zRevOrdinazione
         ComandoUp2.Parameters.AddWithValue("@CF", CODFI)
         ComandoUp2.Parameters.AddWithValue("@Reg", txtReg)
         ComandoUp2.Parameters.AddWithValue("@Logo", LOGO)
-        Dim ReaderUp2 As MySqlDataAdapter = ComandoUp2.ExecuteScalar
+        Dim ReaderUp2 As MySqlDataAdapter
+        If Incr = 1 Then ReaderUp2 = ComandoUp2.ExecuteScalar
 
         'DATI CLIENTE
         'controllo cliente
@@ -341,11 +342,7 @@ Partial Public Class zRevOrdinazione
         Dim ReaderIns3b As MySqlDataAdapter
         ReaderIns3b = ComandoIns3b.ExecuteScalar
         If objConnection.State = ConnectionState.Open Then objConnection.Close()
-        Finally
-        If ReaderID1b IsNot Nothing AndAlso Not ReaderID1b.IsClosed Then ReaderID1b.Close()
-        If objConnection.State = ConnectionState.Open Then objConnection.Close()
-        End Try
-
+        Catch
         ' One line is appended to Error.log in the program folder for each failure. Err.Erl is 0
         ' unless the failing statement carries a line number.
         If Err.Number <> 0 Then
@@ -353,6 +350,10 @@ Partial Public Class zRevOrdinazione
             Dim path As String = Application.StartupPath & "\Error.log"
             IO.File.AppendAllText(path, (DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & ControlChars.NewLine))
         End If
+        Finally
+        If ReaderID1b IsNot Nothing AndAlso Not ReaderID1b.IsClosed Then ReaderID1b.Close()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
+        End Try
     End Sub
 
 End Class
