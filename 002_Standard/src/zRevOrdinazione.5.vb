@@ -184,8 +184,8 @@ errore:
     Private Sub TextBox10_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox10.TextChanged
 
         ' Under On Error Resume Next, a failed conversion of an empty or malformed box skips only
-        ' that assignment and leaves the local at 0. The emptiness tests below then keep Button5
-        ' disabled.
+        ' that assignment and leaves the local at 0. The emptiness tests below, and for TextBox14
+        ' the number test, then keep Button5 disabled.
         On Error Resume Next
 
         Dim totaleparziale As Double
@@ -200,7 +200,7 @@ errore:
 
         ' And does not short-circuit, so every operand is evaluated. Keep each one free of side
         ' effects.
-        If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And totaleparziale <= totaleparzialebarra Then
+        If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And IsNumeric(TextBox14.Text) And totaleparziale <= totaleparzialebarra Then
             Button5.Enabled = True
         Else
             Button5.Enabled = False
@@ -219,7 +219,7 @@ errore:
         totaleparziale = TextBox14.Text * 1
         totaleparzialebarra = TextBox12.Text * 1 * TextBox10.Text
 
-        If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And totaleparziale <= totaleparzialebarra Then
+        If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And IsNumeric(TextBox14.Text) And totaleparziale <= totaleparzialebarra Then
             Button5.Enabled = True
         Else
             Button5.Enabled = False
@@ -264,7 +264,7 @@ errore:
         End If
         totaleparzialebarra = TextBox12.Text * 1 * TextBox10.Text
 
-        If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And totaleparziale <= totaleparzialebarra Then
+        If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And IsNumeric(TextBox14.Text) And totaleparziale <= totaleparzialebarra Then
             Button5.Enabled = True
         Else
             Button5.Enabled = False
@@ -313,7 +313,7 @@ errore:
         totaleparziale = TextBox14.Text * 1
         totaleparzialebarra = TextBox12.Text * 1 * TextBox10.Text
 
-        If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And totaleparziale <= totaleparzialebarra Then
+        If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And IsNumeric(TextBox14.Text) And totaleparziale <= totaleparzialebarra Then
             Button5.Enabled = True
         Else
             Button5.Enabled = False
@@ -332,7 +332,7 @@ errore:
         totaleparziale = TextBox14.Text
         totaleparzialebarra = TextBox12.Text * 1 * TextBox10.Text
 
-        If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And totaleparziale <= totaleparzialebarra Then
+        If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And IsNumeric(TextBox14.Text) And totaleparziale <= totaleparzialebarra Then
             Button5.Enabled = True
         Else
             Button5.Enabled = False
@@ -352,7 +352,7 @@ errore:
         totaleparziale = TextBox14.Text
         totaleparzialebarra = TextBox12.Text * 1 * TextBox10.Text
 
-        If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And totaleparziale <= totaleparzialebarra Then
+        If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And IsNumeric(TextBox14.Text) And totaleparziale <= totaleparzialebarra Then
             Button5.Enabled = True
         Else
             Button5.Enabled = False
