@@ -208,10 +208,10 @@ Partial Public Class zRevOrdinazione
                 Sconti2 = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(6).Value
                 Sconti1 = Math.Round((PrezzoN * Prezziamo) - Netto1, 2, MidpointRounding.AwayFromZero)
                 ValoreTMP = Math.Round((Sconti1 * Sconti2) / 100, 2, MidpointRounding.AwayFromZero)
-                ' Line total with VAT after the discount: (P + (P - D/Q) * R / 100) * Q - D. For
-                ' example, P=10, Q=2, D=4, R=22 gives (10 + 8 * 0,22) * 2 - 4 = 19,52. That equals
+                ' Line total with VAT after the discount: P * Q + (P * Q - D) * R / 100 - D. For
+                ' example, P=10, Q=2, D=4, R=22 gives 20 + 16 * 0,22 - 4 = 19,52. That equals
                 ' the net 16 plus 22% VAT.
-                MyValue1 = Math.Round((PrezzoN + (PrezzoN - (Netto1 / Prezziamo)) * Sconti2 / 100) * Prezziamo - Netto1, 2, MidpointRounding.AwayFromZero)
+                MyValue1 = Math.Round(PrezzoN * Prezziamo + (PrezzoN * Prezziamo - Netto1) * Sconti2 / 100 - Netto1, 2, MidpointRounding.AwayFromZero)
                 DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(8).Value = MyValue1
             Else
                 Double.TryParse(TextBox12.Text, Prezzo)
@@ -258,9 +258,7 @@ Partial Public Class zRevOrdinazione
         sqlcmd.Parameters.AddWithValue("@ARTIVA", tmpstr)
         Dim sqlreader As MySqlDataReader = sqlcmd.ExecuteReader()
 
-        sqlreader.Read()
-
-        TextBox13.Text = sqlreader.Item(0).ToString()
+        If sqlreader.Read() Then TextBox13.Text = sqlreader.Item(0).ToString()
 
         ' The reader must be closed before the connection, because MySQL Connector/NET allows one
         ' open reader per connection.
