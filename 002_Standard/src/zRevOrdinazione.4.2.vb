@@ -65,11 +65,11 @@ Partial Public Class zRevOrdinazione
                         imponibile = Math.Round((imp * prezzo) - sconto, 2, MidpointRounding.AwayFromZero)
                         ivaG = Math.Round((imponibile * ivaz) / 100, 2, MidpointRounding.AwayFromZero)
 
-                        ' VAT applies to cell 4 less this line's per-unit share of the discount
-                        ' (cell 7 / cell 1), and then the whole discount is taken off. For
-                        ' example, cell 4 = 10, cell 1 = 2, discount 4 and rate 22 give ((10 + 8 ×
-                        ' 22 / 100) × 2) − 4 = 19.52.
-                        riducoregainsconto = Math.Round(((imp + ((imp - (sconto / prezzo)) * ivaz) / 100) * prezzo) - sconto, 2, MidpointRounding.AwayFromZero)
+                        ' VAT applies to cell 4 times cell 1 less the discount (cell 7), and then
+                        ' the whole discount is taken off. For example, cell 4 = 10, cell 1 = 2,
+                        ' discount 4 and rate 22 give 20 + 16 × 22 / 100 − 4 = 19.52. It does not
+                        ' divide by cell 1, so a quantity of 0 gives a finite value.
+                        riducoregainsconto = Math.Round(imp * prezzo + (imp * prezzo - sconto) * ivaz / 100 - sconto, 2, MidpointRounding.AwayFromZero)
                         DataGridView1.Rows(r).Cells(8).Value = riducoregainsconto
 
                     Else
