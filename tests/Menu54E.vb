@@ -65,7 +65,7 @@ Public Class Menu54E
                 Call New MySqlCommand("DROP DATABASE IF EXISTS rol", cn).ExecuteNonQuery()
             End Using
             EseguiStub("mariadb", "start")
-            Rete("INSERT INTO TABRete (Nome,PasswordX,NomeLocale,IDRete) VALUES ('Rete Ottica','segreta','Negozio Roma',1)")
+            MySqlEsegui("INSERT INTO TABRete (Nome,PasswordX,NomeLocale,IDRete) VALUES ('Rete Ottica','segreta','Negozio Roma',1)", "rol")
             For Each impostazione As String() In {({"TextBoxDominioMySql", "127.0.0.1"}), ({"TextBoxDataBaseMySql", "rol"}), ({"TextBoxUserMySql", "ottica"}), ({"TextBoxPassMySql", "ottica"}), ({"TextBoxInternetCheck", "1"})}
                 Casella(principale, impostazione(0)).Text = impostazione(1)
             Next
@@ -84,7 +84,7 @@ Public Class Menu54E
             Clicca(Modulo("SincronizzaROL"), "Button1")
             Attendi(Function() messaggi.Count > 1)
             Assert.AreEqual("Sincronizzazione Avviata / Sincronizzazione Terminata.", String.Join(" / ", messaggi))
-            Assert.AreEqual("Negozio Roma|5|8002|Lente Blu", Rete("SELECT NomeLocale,Qt,CodBar,Descr FROM TAB1"))
+            Assert.AreEqual("Negozio Roma|5|8002|Lente Blu", MySqlLeggi("SELECT NomeLocale,Qt,CodBar,Descr FROM TAB1", "rol"))
         Finally
             Esci(principale)
         End Try
@@ -95,19 +95,5 @@ Public Class Menu54E
         Solleva(Casella(form, pulsante), "OnClick")
         Application.DoEvents()
     End Sub
-
-    ' The rows of sql on the network's database (rol), their values joined by |.
-    Private Shared Function Rete(ByVal sql As String) As String
-        Dim righe As New List(Of String)
-        Using cn As New MySqlConnection("Data Source=127.0.0.1;Database=rol;User=ottica;Password=ottica;")
-            cn.Open()
-            Using dr As MySqlDataReader = New MySqlCommand(sql, cn).ExecuteReader()
-                While dr.Read()
-                    righe.Add(String.Join("|", Enumerable.Range(0, dr.FieldCount).Select(Function(i) dr(i).ToString())))
-                End While
-            End Using
-        End Using
-        Return String.Join(vbLf, righe)
-    End Function
 
 End Class

@@ -58,8 +58,8 @@ Public Class Menu54F
                      risposte.Start()
                  End Try
                  Assert.Contains("Sincronizzazione Terminata.", messaggi, String.Join(" / ", messaggi))
-                 Assert.AreEqual("destra|11" & vbLf & "sinistra|11", LeggiRete("SELECT l.Note1,o.ora FROM LentiOcchialiDXOL1 l JOIN OcchialiOL1 o ON o.ID=l.Occhiale UNION ALL SELECT l.Note1,o.ora FROM LentiOcchialiSXOL1 l JOIN OcchialiOL1 o ON o.ID=l.Occhiale"))
-                 Assert.AreEqual("lontano|", LeggiRete("SELECT Radio1,Prescrizione FROM DettaglioMontaturaOL1"))
+                 Assert.AreEqual("destra|11" & vbLf & "sinistra|11", MySqlLeggi("SELECT l.Note1,o.ora FROM LentiOcchialiDXOL1 l JOIN OcchialiOL1 o ON o.ID=l.Occhiale UNION ALL SELECT l.Note1,o.ora FROM LentiOcchialiSXOL1 l JOIN OcchialiOL1 o ON o.ID=l.Occhiale", "rol"))
+                 Assert.AreEqual("lontano|", MySqlLeggi("SELECT Radio1,Prescrizione FROM DettaglioMontaturaOL1", "rol"))
              End Sub)
     End Sub
 
@@ -78,7 +78,7 @@ Public Class Menu54F
                 Call New MySqlCommand("DROP DATABASE IF EXISTS rol", cn).ExecuteNonQuery()
             End Using
             EseguiStub("mariadb", "start")
-            LeggiRete("INSERT INTO TABRete (Nome,PasswordX,NomeLocale,IDRete) VALUES ('Rete Ottica','segreta','Negozio Roma',1)")
+            MySqlEsegui("INSERT INTO TABRete (Nome,PasswordX,NomeLocale,IDRete) VALUES ('Rete Ottica','segreta','Negozio Roma',1)", "rol")
             For Each impostazione As String() In {({"TextBoxDominioMySql", "127.0.0.1"}), ({"TextBoxDataBaseMySql", "rol"}), ({"TextBoxUserMySql", "ottica"}), ({"TextBoxPassMySql", "ottica"}), ({"TextBoxInternetCheck", "1"})}
                 Casella(principale, impostazione(0)).Text = impostazione(1)
             Next
@@ -101,19 +101,5 @@ Public Class Menu54F
         End Try
         Assert.IsEmpty(errori.Where(Function(e) Not e.Contains("GDI+")), String.Join(vbLf, errori))
     End Sub
-
-    ' The rows of a query on the network's database (rol): values joined by |, rows by newline.
-    Private Shared Function LeggiRete(ByVal sql As String) As String
-        Dim righe As New List(Of String)
-        Using cn As New MySqlConnection("Data Source=127.0.0.1;Database=rol;User=ottica;Password=ottica;Convert Zero Datetime=True")
-            cn.Open()
-            Using dr As MySqlDataReader = New MySqlCommand(sql, cn).ExecuteReader()
-                While dr.Read()
-                    righe.Add(String.Join("|", Enumerable.Range(0, dr.FieldCount).Select(Function(i) dr(i).ToString())))
-                End While
-            End Using
-        End Using
-        Return String.Join(vbLf, righe)
-    End Function
 
 End Class

@@ -215,18 +215,18 @@ Friend Module Programma
         Sqlite(nome & ".mdb", File.ReadAllText(Radice("002_Standard", "src", nome & ".sql")))
     End Sub
 
-    ' SQL run on the remote database of the MySQL mode (contabilita on the MariaDB of the tests).
-    Sub MySqlEsegui(ByVal sql As String)
-        Using cn As New MySql.Data.MySqlClient.MySqlConnection(ServerMySql)
+    ' SQL run on a database of the MariaDB of the tests: the MySQL mode's contabilita, unless another is named.
+    Sub MySqlEsegui(ByVal sql As String, Optional ByVal database As String = "contabilita")
+        Using cn As New MySql.Data.MySqlClient.MySqlConnection(ServerMySql(database))
             cn.Open()
             Call New MySql.Data.MySqlClient.MySqlCommand(sql, cn).ExecuteNonQuery()
         End Using
     End Sub
 
     ' The rows of a query on that database, a line each, their columns joined by |.
-    Function MySqlLeggi(ByVal sql As String) As String
+    Function MySqlLeggi(ByVal sql As String, Optional ByVal database As String = "contabilita") As String
         Dim righe As New List(Of String)
-        Using cn As New MySql.Data.MySqlClient.MySqlConnection(ServerMySql)
+        Using cn As New MySql.Data.MySqlClient.MySqlConnection(ServerMySql(database))
             cn.Open()
             Using r As MySql.Data.MySqlClient.MySqlDataReader = New MySql.Data.MySqlClient.MySqlCommand(sql, cn).ExecuteReader()
                 While r.Read()
@@ -237,7 +237,9 @@ Friend Module Programma
         Return String.Join(vbLf, righe)
     End Function
 
-    Private Const ServerMySql As String = "Data Source=127.0.0.1;Database=contabilita;User=ottica;Password=ottica;"
+    Private Function ServerMySql(ByVal database As String) As String
+        Return "Data Source=127.0.0.1;Database=" & database & ";User=ottica;Password=ottica;Convert Zero Datetime=True"
+    End Function
 
     ' SQL run on the storage of a test: that remote database when remoto, else Database.mdb.
     Sub EseguiSu(ByVal remoto As Boolean, ByVal sql As String)
