@@ -541,6 +541,59 @@ Public Class Fornitori
              End Sub)
     End Sub
 
+    ' Sincronizza Anagrafica with no network selected: Avvio says so, and says so again when it is
+    ' pressed again.
+    <Test>
+    Public Sub SincronizzaSenzaReteAvvioRisponde()
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Accedi(messaggi)
+        Try
+            Premi(principale, "SincronizzaAnagraficaToolStripMenuItem")
+            Dim sincronizza As Form = Modulo("SincronizzaAOL")
+            Premi(sincronizza, "Button1")
+            Premi(sincronizza, "Button1")
+            Assert.AreEqual({"Nessuna Rete Selezionata.", "Nessuna Rete Selezionata."}, messaggi.ToArray())
+        Finally
+            Esci(principale)
+        End Try
+    End Sub
+
+    ' Sincronizza Anagrafica: two glasses of one client share a frame; the second has a right and a
+    ' left lens and a frame detail, none of them dated. All are sent, the lenses linked to the
+    ' second glasses.
+    <Test>
+    Public Sub SincronizzaLentiSenzaDataDelSecondoOcchiale()
+        Rete(Sub(principale, messaggi)
+                 Sqlite("Database.mdb", "INSERT INTO Anagrafica (RagioneSociale,Cognome,Nome) VALUES ('','Verdi','Luca')")
+                 Sqlite("Database.mdb", "INSERT INTO Montature (Linea,Modello) VALUES ('Classica','C1')")
+                 Sqlite("Database.mdb", "INSERT INTO Occhiali (Cliente,Montatura,ora,VENDUTO) SELECT (SELECT ID FROM Anagrafica),(SELECT ID FROM Montature),'10','SI'")
+                 Sqlite("Database.mdb", "INSERT INTO Occhiali (Cliente,Montatura,Data,ora,VENDUTO) SELECT Cliente,Montatura,'2022-06-15 00:00:00','11','SI' FROM Occhiali")
+                 Sqlite("Database.mdb", "INSERT INTO LentiOcchialiDX (Occhiale,Note1) SELECT ID,'destra' FROM Occhiali WHERE ora='11'")
+                 Sqlite("Database.mdb", "INSERT INTO LentiOcchialiSX (Occhiale,Note1) SELECT ID,'sinistra' FROM Occhiali WHERE ora='11'")
+                 Sqlite("Database.mdb", "INSERT INTO DettaglioMontatura (Occhiale,Radio1) SELECT ID,'lontano' FROM Occhiali WHERE ora='11'")
+                 Premi(principale, "SincronizzaAnagraficaToolStripMenuItem")
+                 RispondendoSi("Si vuole Sincronizzare", messaggi, Sub() Premi(Modulo("SincronizzaAOL"), "Button1"))
+                 AttendiMessaggio(messaggi, "Sincronizzazione Terminata.")
+                 Assert.AreEqual("destra|11" & vbLf & "sinistra|11", LeggiRete("SELECT l.Note1,o.ora FROM LentiOcchialiDXOL1 l JOIN OcchialiOL1 o ON o.ID=l.Occhiale UNION ALL SELECT l.Note1,o.ora FROM LentiOcchialiSXOL1 l JOIN OcchialiOL1 o ON o.ID=l.Occhiale"))
+                 Assert.AreEqual("lontano|", LeggiRete("SELECT Radio1,Prescrizione FROM DettaglioMontaturaOL1"))
+             End Sub)
+    End Sub
+
+    ' Merce > Sincronizza Rete Merce (SincronizzaROL): a frame whose quantity was left empty and an
+    ' item with no code do not stop the sync; the other goods reach the network.
+    <Test>
+    Public Sub SincronizzaReteMerceConQuantitaVuota()
+        Rete(Sub(principale, messaggi)
+                 Sqlite("Database.mdb", "INSERT INTO Table20 (CODICE,CampoA1,CampoA2,CampoA3,CampoN1,CampoN2) VALUES ('1','8001','M1','Montatura Rossa',NULL,1),(NULL,'8003','M3','Astuccio',2,1),('2','8002','M2','Lente Blu',5,1)")
+                 messaggi.Clear()
+                 Premi(principale, "SincronizzaReteToolStripMenuItem")
+                 Premi(Modulo("SincronizzaROL"), "Button1")
+                 Attendi(Function() messaggi.Count > 1)
+                 Assert.AreEqual("Sincronizzazione Avviata / Sincronizzazione Terminata.", String.Join(" / ", messaggi))
+                 Assert.AreEqual("Negozio Roma|5|8002|Lente Blu", LeggiRete("SELECT NomeLocale,Qt,CodBar,Descr FROM TAB1"))
+             End Sub)
+    End Sub
+
     ' A test of the shops' network: the program started and connected as Negozio Roma, then prova.
     ' Mono's painting can meet the progress bars that the program's background workers set from
     ' their own thread; such an error is recorded, not shown, and only it may occur.
@@ -661,16 +714,7 @@ Public Class Fornitori
     End Function
 
     Private Shared Function LeggiMySql(ByVal database As String, ByVal sql As String) As String
-        Dim righe As New List(Of String)
-        Using cn As New MySqlConnection("Data Source=127.0.0.1;Database=" & database & ";User=ottica;Password=ottica;Convert Zero Datetime=True")
-            cn.Open()
-            Using dr As MySqlDataReader = New MySqlCommand(sql, cn).ExecuteReader()
-                While dr.Read()
-                    righe.Add(String.Join("|", Enumerable.Range(0, dr.FieldCount).Select(Function(i) dr(i).ToString())))
-                End While
-            End Using
-        End Using
-        Return String.Join(vbLf, righe)
+        Return MySqlLeggi(sql, database)
     End Function
 
 End Class

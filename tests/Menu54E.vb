@@ -1,8 +1,7 @@
-Imports MySql.Data.MySqlClient
 Imports NUnit.Framework
 
-' The mail to a supplier when its server does not answer, MODIFICA of Opzioni > Server Remoto
-' answered No, and the network sync of a stock with a frame whose quantity was left empty.
+' The mail to a supplier when its server does not answer, and MODIFICA of Opzioni > Server Remoto
+' answered No.
 <TestFixture>
 Public Class Menu54E
 
@@ -47,44 +46,6 @@ Public Class Menu54E
             remoto.Close()
             Assert.AreEqual("Il servizio è già attivo. Modificare i parametri?", String.Join(" / ", messaggi))
             Assert.AreEqual(log, MySqlLeggi("SELECT count(*) FROM Operazioni WHERE Testo='MODIFICATO SISTEMA iNet'"))
-        Finally
-            Esci(principale)
-        End Try
-    End Sub
-
-    ' The shop connected to its network (Anagrafica On Line > Seleziona Rete, SelROL), then Merce >
-    ' Sincronizza Rete Merce (SincronizzaROL): a frame whose quantity was left empty and an item
-    ' with no code do not stop the sync; the other goods reach the network.
-    <Test>
-    Public Sub SincronizzaReteMerceConQuantitaVuota()
-        Dim messaggi As New List(Of String)
-        Dim principale As Form = Accedi(messaggi)
-        Try
-            Using cn As New MySqlConnection("Data Source=127.0.0.1;User=ottica;Password=ottica;")
-                cn.Open()
-                Call New MySqlCommand("DROP DATABASE IF EXISTS rol", cn).ExecuteNonQuery()
-            End Using
-            EseguiStub("mariadb", "start")
-            MySqlEsegui("INSERT INTO TABRete (Nome,PasswordX,NomeLocale,IDRete) VALUES ('Rete Ottica','segreta','Negozio Roma',1)", "rol")
-            For Each impostazione As String() In {({"TextBoxDominioMySql", "127.0.0.1"}), ({"TextBoxDataBaseMySql", "rol"}), ({"TextBoxUserMySql", "ottica"}), ({"TextBoxPassMySql", "ottica"}), ({"TextBoxInternetCheck", "1"})}
-                Casella(principale, impostazione(0)).Text = impostazione(1)
-            Next
-            Premi(principale, "ToolStripMenuItem68")
-            Dim selezione As Form = Modulo("SelROL")
-            For Each valore As String() In {({"TextBox1", "Rete Ottica"}), ({"TextBox2", "segreta"}), ({"TextBox3", "Negozio Roma"})}
-                Casella(selezione, valore(0)).Text = valore(1)
-            Next
-            Clicca(selezione, "Button1")
-            Attendi(Function() selezione.IsDisposed)
-            Casella(principale, "TextBoxInternetCheck").Text = "1"
-
-            Sqlite("Database.mdb", "INSERT INTO Table20 (CODICE,CampoA1,CampoA2,CampoA3,CampoN1,CampoN2) VALUES ('1','8001','M1','Montatura Rossa',NULL,1),(NULL,'8003','M3','Astuccio',2,1),('2','8002','M2','Lente Blu',5,1)")
-            messaggi.Clear()
-            Premi(principale, "SincronizzaReteToolStripMenuItem")
-            Clicca(Modulo("SincronizzaROL"), "Button1")
-            Attendi(Function() messaggi.Count > 1)
-            Assert.AreEqual("Sincronizzazione Avviata / Sincronizzazione Terminata.", String.Join(" / ", messaggi))
-            Assert.AreEqual("Negozio Roma|5|8002|Lente Blu", MySqlLeggi("SELECT NomeLocale,Qt,CodBar,Descr FROM TAB1", "rol"))
         Finally
             Esci(principale)
         End Try
