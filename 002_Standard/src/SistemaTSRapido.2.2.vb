@@ -122,23 +122,28 @@ Partial Public Class SistemaTSRapido
                 Dim cmdX As New OleDb.OleDbCommand(CMDSQL, objConnection)
                 cmdX.Parameters.AddWithValue("?", TextBox1.Text)
                 Dim rsX As OleDb.OleDbDataReader = cmdX.ExecuteReader
-                rsX.Read()
-                ' Columns are read by position (0, 3, 9, 19) in Merce's column order, so adding or
-                ' reordering columns in that table changes what lands in each control.
-                TextBox12.Text = rsX.Item(0)
+                Try
+                    rsX.Read()
+                    ' Columns are read by position (0, 3, 9, 19) in Merce's column order, so adding or
+                    ' reordering columns in that table changes what lands in each control.
+                    TextBox12.Text = rsX.Item(0)
 
-                NumericUpDown1.Value = 1
-                NumericUpDown2.Value = rsX.Item(9).ToString
-                If rsX.Item(19).ToString = "SI" Then
-                    ComboBox2.SelectedItem = "AD - Marchio CE"
-                End If
+                    NumericUpDown1.Value = 1
+                    NumericUpDown2.Value = rsX.Item(9).ToString
+                    If rsX.Item(19).ToString = "SI" Then
+                        ComboBox2.SelectedItem = "AD - Marchio CE"
+                    End If
 
-                ' Replacing the barcode with the description raises TextChanged again. The lookup
-                ' only repeats if the new text is itself a valid 13- or 12-digit code. The UPC
-                ' block below also tests this new text, not the original barcode.
-                TextBox1.Text = rsX.Item(3).ToString
-
-                rsX.Close()
+                    ' Replacing the barcode with the description raises TextChanged again. The lookup
+                    ' only repeats if the new text is itself a valid 13- or 12-digit code. The UPC
+                    ' block below also tests this new text, not the original barcode.
+                    TextBox1.Text = rsX.Item(3).ToString
+                Finally
+                    rsX.Close()
+                    If objConnection.State = ConnectionState.Open Then
+                        objConnection.Close()
+                    End If
+                End Try
 
             End If
             If objConnection.State = ConnectionState.Open Then
@@ -167,18 +172,23 @@ Partial Public Class SistemaTSRapido
                 Dim cmdX As New OleDb.OleDbCommand(CMDSQL, objConnection)
                 cmdX.Parameters.AddWithValue("?", TextBox1.Text)
                 Dim rsX As OleDb.OleDbDataReader = cmdX.ExecuteReader
-                rsX.Read()
-                TextBox12.Text = rsX.Item(0)
+                Try
+                    rsX.Read()
+                    TextBox12.Text = rsX.Item(0)
 
-                NumericUpDown1.Value = 1
-                NumericUpDown2.Value = rsX.Item(9).ToString
-                If rsX.Item(19).ToString = "SI" Then
-                    ComboBox2.SelectedItem = "AD - Marchio CE"
-                End If
+                    NumericUpDown1.Value = 1
+                    NumericUpDown2.Value = rsX.Item(9).ToString
+                    If rsX.Item(19).ToString = "SI" Then
+                        ComboBox2.SelectedItem = "AD - Marchio CE"
+                    End If
 
-                TextBox1.Text = rsX.Item(3).ToString
-
-                rsX.Close()
+                    TextBox1.Text = rsX.Item(3).ToString
+                Finally
+                    rsX.Close()
+                    If objConnection.State = ConnectionState.Open Then
+                        objConnection.Close()
+                    End If
+                End Try
 
             End If
             If objConnection.State = ConnectionState.Open Then
@@ -297,23 +307,12 @@ Partial Public Class SistemaTSRapido
         rs.Read()
         ' Every grid row of this save gets the same NewIDL as IDOperazione, which groups them as
         ' one operation.
-        NewIDL = rs.Item(0) + 1
+        If IsDBNull(rs.Item(0)) Then
+            NewIDL = 1
+        Else
+            NewIDL = rs.Item(0) + 1
+        End If
         rs.Close()
-
-        ' When no Materiale row matches, Read returns False, Item throws and the catch leaves
-        ' NewCodInterno and NewIVAConsigliata empty.
-        Try
-            CmdSQL2 = "SELECT CodInterno,IVAConsigliata FROM Materiale WHERE Merce=?"
-            Dim cmdX As New OleDb.OleDbCommand(CmdSQL2, objConnection)
-            cmdX.Parameters.AddWithValue("?", TextBox12.Text)
-            Dim rsX As OleDb.OleDbDataReader = cmdX.ExecuteReader
-            rsX.Read()
-            NewCodInterno = rsX.Item(0)
-            NewIVAConsigliata = rsX.Item(1)
-            rsX.Close()
-        Catch ex As Exception
-
-        End Try
 
         ' When no Anagrafica row has this fiscal code, newIDS stays 0 and the rows are saved with
         ' IDCliente 0.
@@ -322,8 +321,7 @@ Partial Public Class SistemaTSRapido
             Dim cmdX As New OleDb.OleDbCommand(CmdSQL2, objConnection)
             cmdX.Parameters.AddWithValue("?", TextBox20.Text)
             Dim rsX As OleDb.OleDbDataReader = cmdX.ExecuteReader
-            rsX.Read()
-            newIDS = rsX.Item(0)
+            If rsX.Read() Then newIDS = rsX.Item(0)
             rsX.Close()
         Catch ex As Exception
 
@@ -331,6 +329,26 @@ Partial Public Class SistemaTSRapido
 
         'Inserimento nel DB Vendite
         For I = 0 To DataGridView2.Rows.Count - 1
+
+            ' Each row's goods ID is in grid column 5. When no Materiale row matches, Read returns
+            ' False, Item throws and the catch leaves NewCodInterno and NewIVAConsigliata empty.
+            NewCodInterno = ""
+            NewIVAConsigliata = ""
+            Try
+                CmdSQL2 = "SELECT CodInterno,IVAConsigliata FROM Materiale WHERE Merce=?"
+                Dim cmdX As New OleDb.OleDbCommand(CmdSQL2, objConnection)
+                cmdX.Parameters.AddWithValue("?", "" & DataGridView2.Item(5, I).Value)
+                Dim rsX As OleDb.OleDbDataReader = cmdX.ExecuteReader
+                Try
+                    rsX.Read()
+                    NewCodInterno = rsX.Item(0)
+                    NewIVAConsigliata = rsX.Item(1)
+                Finally
+                    rsX.Close()
+                End Try
+            Catch ex As Exception
+
+            End Try
 
             ' OleDb binds "?" placeholders by position, not by name. The 13 AddWithValue calls
             ' below must stay in the same order as the 13 placeholders. CH and ModPag are fixed as
@@ -345,7 +363,7 @@ Partial Public Class SistemaTSRapido
             CmdSQL2 = CmdSQL2 & "?,?,?,?,?)"
             cmd = New OleDb.OleDbCommand(CmdSQL2, objConnection)
             cmd.Parameters.AddWithValue("?", NewIDL)
-            cmd.Parameters.AddWithValue("?", TextBox12.Text)
+            cmd.Parameters.AddWithValue("?", "" & DataGridView2.Item(5, I).Value)
             cmd.Parameters.AddWithValue("?", DataGridView2.Item(1, I).Value.ToString)
             cmd.Parameters.AddWithValue("?", "" & DataGridView2.Item(2, I).Value)
             cmd.Parameters.AddWithValue("?", "" & DataGridView2.Item(3, I).Value)
