@@ -258,6 +258,8 @@ Partial Public Class SistemaTSRapido
                     Carattere = "  "
                 Case 4
                     Carattere = "   "
+                Case Else
+                    Carattere = Space(Math.Max(0, 7 - DataGridView2.Item(3, i4).Value.ToString.Length))
             End Select
             Spazi1 = Spazi1 & " " & DataGridView2.Item(1, i4).Value & " €" & Carattere & DataGridView2.Item(3, i4).Value & Chr(13) & Chr(10)
             ' The running total is quantity times unit price. It is rounded to two decimals only
@@ -277,6 +279,8 @@ Partial Public Class SistemaTSRapido
                 Carattere = "  "
             Case 4
                 Carattere = "   "
+            Case Else
+                Carattere = Space(Math.Max(0, 7 - My.Forms.Principale.ControlloDecimali(f).ToString.Length))
         End Select
 
         Spazi1 = Spazi1 & " Totale                            €" & Carattere & My.Forms.Principale.ControlloDecimali(Math.Round(f, 2)) & Chr(13) & Chr(10)
