@@ -505,25 +505,6 @@ Partial Public Class SistemaTSRapido
         If objConnection.State = ConnectionState.Closed Then
             objConnection.Open()
         End If
-        ' This is a string comparison, not a numeric one: an empty box or "0" is not greater than
-        ' "0" and takes the refund branch.
-        If (TextBox12.Text > "0") Then
-            sqlStr = "SELECT CodInterno,IVAconsigliata FROM Materiale WHERE Merce=?"
-            Dim ComandoXX As New OleDbCommand(sqlStr, objConnection)
-            ComandoXX.Parameters.AddWithValue("?", TextBox12.Text)
-            Dim ReaderMERCE As OleDbDataReader
-            ReaderMERCE = ComandoXX.ExecuteReader()
-            ' If no Materiale row matches the goods code, Read returns False and reading column 0
-            ' throws.
-            ReaderMERCE.Read()
-            ReCodMerce = ReaderMERCE(0)
-            ReIVA = ReaderMERCE(1)
-            ReaderMERCE.Close()
-        Else
-            ReCodMerce = "00000" ' Non determinato rimborso verra gestito a parte quindi
-            ReIVA = "0"
-        End If
-
         sqlStr = "SELECT count(*) FROM Anagrafica WHERE CodiceFiscale='" & Me.TextBox20.Text.Replace("'", "''") & "'"
 
         CommandXX = New OleDbCommand(sqlStr, objConnection)
@@ -569,6 +550,30 @@ Partial Public Class SistemaTSRapido
         'Costruzione Query Lista della Vendita
         Dim wx As Integer = 0
         For wx = 0 To DataGridView2.Rows.Count - 1
+            ' Each row's goods code is in grid column 5. This is a string comparison, not a numeric
+            ' one: an empty cell or "0" is not greater than "0" and takes the refund branch.
+            If (CStr(DataGridView2.Item(5, wx).Value) > "0") Then
+                sqlStr = "SELECT CodInterno,IVAconsigliata FROM Materiale WHERE Merce=?"
+                Dim ComandoXX As New OleDbCommand(sqlStr, objConnection)
+                ComandoXX.Parameters.AddWithValue("?", CStr(DataGridView2.Item(5, wx).Value))
+                Dim ReaderMERCE As OleDbDataReader
+                ReaderMERCE = ComandoXX.ExecuteReader()
+                ' If no Materiale row matches the goods code, Read returns False and reading column 0
+                ' throws.
+                Try
+                    ReaderMERCE.Read()
+                    ReCodMerce = ReaderMERCE(0)
+                    ReIVA = ReaderMERCE(1)
+                Catch
+                    ReaderMERCE.Close()
+                    objConnection.Close()
+                    Throw
+                End Try
+                ReaderMERCE.Close()
+            Else
+                ReCodMerce = "00000" ' Non determinato rimborso verra gestito a parte quindi
+                ReIVA = "0"
+            End If
             sqlStr = "INSERT INTO StoricoListaVendite (IDLista,IDMerce,Descrizione,"
             sqlStr = sqlStr & "Qta,PrezzoUnitario,CodiceInterno,"
             sqlStr = sqlStr & "CH,IVA,DataLista,ModPag,"
@@ -587,7 +592,7 @@ Partial Public Class SistemaTSRapido
             sqlStr = sqlStr & Me.DateTimePicker1.Value.Date.ToString.Substring(0, 10) & "','" & "Contanti" & "',"
             sqlStr = sqlStr & "'" & Me.TextBox23.Text.Replace("'", "''") & "'," & OdID & ",'" & Me.TextBox20.Text.Replace("'", "''") & "','" & Replace(CStr(DataGridView2.Item(4, wx).Value), "'", "''") & "','" & TextBox21.Text.Replace("'", "''") & "')"
             CommandXX = New OleDbCommand(sqlStr, objConnection)
-            CommandXX.Parameters.AddWithValue("?", TextBox12.Text)
+            CommandXX.Parameters.AddWithValue("?", CStr(DataGridView2.Item(5, wx).Value))
             CommandXX.Parameters.AddWithValue("?", DataGridView2.Item(2, wx).Value)
             Dim adapter As OleDbDataAdapter
             adapter = CommandXX.ExecuteScalar()
@@ -646,6 +651,9 @@ Partial Public Class SistemaTSRapido
         Catch ex As Exception
             ' If no list matches the receipt number and date, Read returns False and reading
             ' column 0 throws; the document ID then falls back to 0.
+            If ReaderYY IsNot Nothing Then
+                ReaderYY.Close()
+            End If
             NewIDL = 0
         End Try
         sqlStr = "INSERT INTO SistemaTSGestione (TipoDiOperazione,DataOperazione,CodiceFiscale,TipoDocumento,IDDocumento,PagAnticipato,IDEsito,DataPagamento)"
