@@ -160,11 +160,12 @@ Partial Public Class SistemaTSRapido
                 ' The data-entry form is opened only when Principale.TextBoxiAccount holds "0".
                 If Principale.TextBoxiAccount.Text = "0" Then
                     SistemaTSdati.Close()
-                    SistemaTSdati.MdiParent = Me
+                    SistemaTSdati.MdiParent = Me.MdiParent
                     SistemaTSdati.Show()
                 End If
             End If
             Me.Close()
+            Exit Sub
         Else
             ' carica i dati
             strQuery = "SELECT * FROM SistemaTSdati Order By ID Desc"
