@@ -122,7 +122,8 @@ Partial Public Class SistemaTSRapido
                 TCP00.DownloadFile("http://downloads.example/public/Software/SistemaTS/SanitelCF.cer", (Application.StartupPath & "\SanitelCF.cer"))
                 Cursor.Current = Cursors.Default
             Catch ex As Exception
-
+                Cursor.Current = Cursors.Default
+                MessageBox.Show("Impossibile scaricare il certificato SanitelCF.cer: " & ex.Message)
             End Try
 
         End If
@@ -133,7 +134,8 @@ Partial Public Class SistemaTSRapido
                 Cursor.Current = Cursors.Default
                 TCP00.Dispose()
             Catch ex As Exception
-
+                Cursor.Current = Cursors.Default
+                MessageBox.Show("Impossibile scaricare lo schema schema.xsd: " & ex.Message)
             End Try
 
         End If
