@@ -80,8 +80,8 @@ Partial Public Class SistemaTSRegistratoreCassa
 
         If NumeroGiorniTroviInNettuna300Temp > 0 Then
 
-            'Ciclo e carico ordinatamente le date presenti in Nettuna700Temp
-            stringasql = "SELECT Distinct(Data) FROM Nettuna700Temp"
+            'Ciclo e carico ordinatamente le date presenti in Nettuna300Temp
+            stringasql = "SELECT Distinct(Data) FROM Nettuna300Temp"
             comandoSQL = New OleDbCommand(stringasql, objConnection)
             ListaDate = comandoSQL.ExecuteReader()
             ' The loop runs once per counted date and reads exactly one row each time.
@@ -222,11 +222,13 @@ Partial Public Class SistemaTSRegistratoreCassa
         Dim sr1 As StreamReader
         Dim sr2 As StreamReader
         sr1 = New StreamReader(file1)
+        Try
         Dim line As String = ""
 
         ' A second reader on the same file finds the device number first, so it is known before
         ' any receipt is parsed even when the DK line comes late in the file.
         sr2 = New StreamReader(file1)
+        Try
         Dim line2 As String = ""
 
         Do
@@ -249,7 +251,9 @@ Partial Public Class SistemaTSRegistratoreCassa
             End If
         Loop Until line2 Is Nothing
 
+        Finally
         sr2.Close()
+        End Try
 
         Do
             ' Read the file and display it line by line. 
@@ -335,7 +339,9 @@ Partial Public Class SistemaTSRegistratoreCassa
 
         Loop Until line Is Nothing
 
+        Finally
         sr1.Close()
+        End Try
 
         If objConnection.State = ConnectionState.Open Then
             objConnection.Close()
@@ -381,6 +387,7 @@ Partial Public Class SistemaTSRegistratoreCassa
         ' Excel is reached by late binding, so it must be installed on the machine and every call
         ' on these objects is resolved at run time.
         xlApp = CreateObject("Excel.Application")
+        Try
         xlWb = xlApp.Workbooks.Open(percorsofile)
         xlSheet = xlWb.Worksheets(1)
         xlSheet.activate()
@@ -415,7 +422,7 @@ Partial Public Class SistemaTSRegistratoreCassa
             If Len(ScontrinoCodiceFiscale) <> 16 Then
                 datacaricata = False
             End If
-            If Not ScontrinoDataDocumento.ToString.Contains("/") Then
+            If Len(RigaCaricata) < 10 Then
                 datacaricata = False
             End If
             ' Commas are removed before the check, so "12,50" is tested as "1250". Appending ""
@@ -437,10 +444,14 @@ Partial Public Class SistemaTSRegistratoreCassa
 
         Next
 
+        Finally
         'Chiudiamo il file Excel, e il programma Excel
-        xlWb.close()
+        If xlWb IsNot Nothing Then
+            xlWb.close()
+        End If
         ' Closing the workbook alone leaves the Excel process running; Quit ends it.
         xlApp.quit()
+        End Try
 
         If objConnection.State = ConnectionState.Open Then
             objConnection.Close()
@@ -667,6 +678,7 @@ Partial Public Class SistemaTSRegistratoreCassa
         ValDB = 0
         NumeroFiscale = FreeFile()
         FileOpen(NumeroFiscale, percorsofile, OpenMode.Input)
+        Try
         If (objConnection.State = ConnectionState.Closed) Then
             objConnection.Open()
         End If
@@ -676,7 +688,7 @@ Partial Public Class SistemaTSRegistratoreCassa
             Dim LineaDelFile As String = LineInput(NumeroFiscale).ToString
             Dim array_temp As String() = LineaDelFile.Split(";"c)
 
-            If array_temp.GetLength(0) > 6 AndAlso IsNumeric(array_temp(1)) And IsNumeric(array_temp(0)) And IsNumeric(array_temp(6)) Then
+            If array_temp.GetLength(0) > 6 AndAlso IsNumeric(array_temp(1)) AndAlso IsNumeric(array_temp(0)) AndAlso IsNumeric(array_temp(6)) Then
 
 
                 ValDA = array_temp(0).ToString.Substring(array_temp(0).Length - 3, 3)
@@ -697,11 +709,13 @@ Partial Public Class SistemaTSRegistratoreCassa
                 Dim dataadapter As OleDb.OleDbDataAdapter = comando.ExecuteScalar()
             End If
         Loop
+        Finally
 
         If (objConnection.State = ConnectionState.Open) Then
             objConnection.Close()
         End If
         FileClose(NumeroFiscale)
+        End Try
 
     End Sub
 End Class
