@@ -32,6 +32,7 @@ Partial Public Class SistemaTSRegistratoreCassa
         ' exactly "Da Inoltrare". Column 0 must hold the record ID. For example, 10 visible rows
         ' with 3 of them "Da Inoltrare" send 3 UPDATE commands. Every other row keeps its device
         ' number.
+        Try
         For p01 As Integer = 0 To DataGridView6.RowCount - 1
             If (DataGridView6.Item(6, p01).Value = "Da Inoltrare") Then
                 ' TabCassa comes from the model's radio button, so the update goes to the table of
@@ -48,9 +49,11 @@ Partial Public Class SistemaTSRegistratoreCassa
                 Dim dsa As OleDbDataAdapter = coma.ExecuteScalar
             End If
         Next
-        If objConnection.State = ConnectionState.Open Then
-            objConnection.Close()
-        End If
+        Finally
+            If objConnection.State = ConnectionState.Open Then
+                objConnection.Close()
+            End If
+        End Try
         MsgBox("Operazione Terminata!", MsgBoxStyle.Information)
 
         ' Reloads the grid from TabCassa, so the list shows what the table now holds rather than
@@ -91,6 +94,7 @@ Partial Public Class SistemaTSRegistratoreCassa
         If objConnection.State = ConnectionState.Closed Then
             objConnection.Open()
         End If
+        Try
         For p01 As Integer = 0 To DataGridView6.RowCount - 1
             If (DataGridView6.Item(6, p01).Value = "Da Inoltrare") Then
                 ' "DELETE * FROM" is the Access/Jet form of DELETE. The single "?" is bound to the
@@ -101,9 +105,11 @@ Partial Public Class SistemaTSRegistratoreCassa
                 Dim dsa As OleDbDataAdapter = coma.ExecuteScalar
             End If
         Next
-        If objConnection.State = ConnectionState.Open Then
-            objConnection.Close()
-        End If
+        Finally
+            If objConnection.State = ConnectionState.Open Then
+                objConnection.Close()
+            End If
+        End Try
         MsgBox("Operazione Terminata!", MsgBoxStyle.Information)
 
         ' Reload so the deleted rows leave the grid. Until then the grid still shows them.
