@@ -33,6 +33,7 @@ Partial Public Class SistemaTSRegistratoreCassa
         Dim line As String
 
         line = objReader.ReadToEnd()
+        objReader.Close()
 
         Dim lineBuilder As String = ""
         Dim rigasporca As Object = 0
@@ -560,6 +561,7 @@ Partial Public Class SistemaTSRegistratoreCassa
         Dim line As String
 
         line = objReader.ReadToEnd()
+        objReader.Close()
 
         Dim lineBuilder As String = ""
         Dim rigasporca As Object = 0
