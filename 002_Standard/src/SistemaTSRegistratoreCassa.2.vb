@@ -325,6 +325,7 @@ Err_Handler:
         Dim StringaTotaleCassa As String = ""
         Contscontrini = 0
         Dim objReader As New StreamReader(file)
+        Try
         Dim sLine As String = ""
 
         Do
@@ -386,7 +387,9 @@ Err_Handler:
                 End If
             End If
         Loop Until sLine Is Nothing
+        Finally
         objReader.Close()
+        End Try
         ' MsgBox is modal, so the counters are zeroed and Timer3 stopped only after the user
         ' closes the summary. The zeroing lets the next import count from zero.
         MsgBox("Totale Scontrini Inseriti  : " & ContatoreInseriti & vbCrLf & "Totale Scontrini Già Inseriti Manualmente : " & ContatoreStoricoListaVendite & vbCrLf & "Totale Scontrini Già Inseriti da Smarty EPM : " & ContatoreStoricoTempCassa, vbInformation)
@@ -483,6 +486,7 @@ Err_Handler:
         Dim StringaTotaleCassa As String
         Contscontrini = 0
         Dim objReader As New StreamReader(file1)
+        Try
         Dim sLine As String = ""
         Dim y As Integer
         StringaTotaleCassa = ""
@@ -563,7 +567,9 @@ Err_Handler:
                 End If
             End If
         Loop Until sLine Is Nothing
+        Finally
         objReader.Close()
+        End Try
         MsgBox("Totale Scontrini Inseriti  : " & ContatoreInseriti & vbCrLf & "Totale Scontrini Già Inseriti Manualmente : " & ContatoreStoricoListaVendite & vbCrLf & "Totale Scontrini Già Inseriti da -microlec Edoplus : " & ContatoreStoricoTempCassa, vbInformation)
 
         ContatoreInseriti = 0
@@ -668,6 +674,7 @@ Err_Handler:
         Dim StringaTotaleCassa As String = ""
         Contscontrini = 0
         Dim objReader As New StreamReader(file1)
+        Try
         Dim sLine As String = ""
 
         Do
@@ -715,12 +722,14 @@ Err_Handler:
                 End If
             End If
         Loop Until sLine Is Nothing
+        Finally
         objReader.Close()
         ' This reader closes the shared connection when it finishes; the other readers leave
         ' its state as it is.
         If objConnection.State = ConnectionState.Open Then
             objConnection.Close()
         End If
+        End Try
         ContatoreCassaTotale = ProgressBar1.Maximum
         MsgBox("Totale Scontrini Inseriti  : " & ContatoreInseriti & vbCrLf & "Totale Scontrini Già Inseriti Manualmente : " & ContatoreStoricoListaVendite & vbCrLf & "Totale Scontrini Già Inseriti da RCH : " & ContatoreStoricoTempCassa, vbInformation)
         ContatoreInseriti = 0
