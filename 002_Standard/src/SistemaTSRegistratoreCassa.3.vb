@@ -127,7 +127,7 @@ Partial Public Class SistemaTSRegistratoreCassa
             cmdcredenziali_Letto.Parameters.AddWithValue("@NumeroDispositivo", If(DispositivoSC, ""))
             cmdcredenziali_Letto.Parameters.AddWithValue("@DataEmissione", CStr(DataSC))
             cmdcredenziali_Letto.Parameters.AddWithValue("@TotaleLMN", If(TotaleSC, ""))
-            readerLetto_Letto = cmdcredenziali_Letto.ExecuteReader()
+            cmdcredenziali_Letto.ExecuteNonQuery()
             ContatoreInseriti = ContatoreInseriti + 1
         End If
         ContatoreCassaTotale = ContatoreCassaTotale + 1
@@ -168,17 +168,21 @@ Partial Public Class SistemaTSRegistratoreCassa
             Dim rw As Integer
             'Creo l'applicazione Excel 
             xlapp = CreateObject("Excel.Application")
-            xlwb = xlapp.Workbooks.Open(file1)
-            xlws = xlwb.Worksheets(1) ' primo foglio 
-            xlws.activate()
-            rw = 1
-            ' Stops at the first empty cell in column A of the first sheet. With rows 1 to 10
-            ' filled it returns 11.
-            Do Until xlws.Cells(rw, 1).Value Is Nothing
-                rw = rw + 1
-            Loop
-            xlwb.close()
-            xlapp.quit()
+            xlwb = Nothing
+            Try
+                xlwb = xlapp.Workbooks.Open(file1)
+                xlws = xlwb.Worksheets(1) ' primo foglio 
+                xlws.activate()
+                rw = 1
+                ' Stops at the first empty cell in column A of the first sheet. With rows 1 to 10
+                ' filled it returns 11.
+                Do Until xlws.Cells(rw, 1).Value Is Nothing
+                    rw = rw + 1
+                Loop
+            Finally
+                If xlwb IsNot Nothing Then xlwb.close()
+                xlapp.quit()
+            End Try
             Return rw
         Else
             Dim contatore As Integer = 0
@@ -439,19 +443,23 @@ Partial Public Class SistemaTSRegistratoreCassa
         ' code, a date or a numeric amount are left out. Invoices go as device 1, as the other
         ' invoices sent.
         Dim xlApp As Object = CreateObject("Excel.Application")
-        Dim xlWb As Object = xlApp.Workbooks.Open(percorsofile)
-        Dim xlSheet As Object = xlWb.Worksheets(1)
-        Dim r As Integer = 1
-        Do While xlSheet.Cells(r, 1).Value IsNot Nothing
-            Dim CodiceFiscale As String = xlSheet.Cells(r, 5).Value & ""
-            Dim Importo As String = xlSheet.Cells(r, 3).Value & ""
-            If CodiceFiscale.Length = 16 AndAlso IsNumeric(Importo.Replace(",", "")) AndAlso IsDate(xlSheet.Cells(r, 2).Value) Then
-                InserisciScontrinodaFile(CodiceFiscale, xlSheet.Cells(r, 1).Value & "", "1", Importo, CDate(xlSheet.Cells(r, 2).Value))
-            End If
-            r += 1
-        Loop
-        xlWb.close()
-        xlApp.quit()
+        Dim xlWb As Object = Nothing
+        Try
+            xlWb = xlApp.Workbooks.Open(percorsofile)
+            Dim xlSheet As Object = xlWb.Worksheets(1)
+            Dim r As Integer = 1
+            Do While xlSheet.Cells(r, 1).Value IsNot Nothing
+                Dim CodiceFiscale As String = xlSheet.Cells(r, 5).Value & ""
+                Dim Importo As String = xlSheet.Cells(r, 3).Value & ""
+                If CodiceFiscale.Length = 16 AndAlso IsNumeric(Importo.Replace(",", "")) AndAlso IsDate(xlSheet.Cells(r, 2).Value) Then
+                    InserisciScontrinodaFile(CodiceFiscale, xlSheet.Cells(r, 1).Value & "", "1", Importo, CDate(xlSheet.Cells(r, 2).Value))
+                End If
+                r += 1
+            Loop
+        Finally
+            If xlWb IsNot Nothing Then xlWb.close()
+            xlApp.quit()
+        End Try
         FineImportazione()
     End Sub
 
