@@ -141,6 +141,7 @@ Partial Public Class SistemaTSRegistratoreCassa
                     End If
                     If (riga1Emotiq.Contains("     DOCUMENTO COMMERCIALE")) Then
                         RicominciaScansioneEmotiq = "SI"
+                        SiNoEmotiq = "SI"
                     End If
                 End If
             End If
@@ -509,6 +510,7 @@ Partial Public Class SistemaTSRegistratoreCassa
         NumeroFiscale = FreeFile()
         ' FreeFile picks an unused legacy file number; FileClose at the end releases it.
         FileOpen(NumeroFiscale, percorsofile, OpenMode.Input)
+        Try
         If (objConnection.State = ConnectionState.Closed) Then
             objConnection.Open()
         End If
@@ -519,10 +521,10 @@ Partial Public Class SistemaTSRegistratoreCassa
             ' carica il file della lista e converte in array
             Dim array_temp As String() = LineaDelFile.Split(";"c)
 
-            ' AndAlso must stay first. The And operands after it index up to field 6 and are all
-            ' evaluated, so they are safe only once the length test passed. Rows with fewer than
+            ' The length test must stay first. The AndAlso operands after it index up to field 6
+            ' and are evaluated only once the length test passed. Rows with fewer than
             ' seven fields, or with non-numeric fields 0, 1 or 6 such as headings, are skipped.
-            If array_temp.GetLength(0) > 6 AndAlso IsNumeric(array_temp(1)) And IsNumeric(array_temp(0)) And IsNumeric(array_temp(6)) Then
+            If array_temp.GetLength(0) > 6 AndAlso IsNumeric(array_temp(1)) AndAlso IsNumeric(array_temp(0)) AndAlso IsNumeric(array_temp(6)) Then
 
 
                 ' Keeps the last three characters of field 0; the field needs at least three
@@ -544,11 +546,13 @@ Partial Public Class SistemaTSRegistratoreCassa
                 Dim dataadapter As OleDb.OleDbDataAdapter = comando.ExecuteScalar()
             End If
         Loop
+        Finally
 
         If (objConnection.State = ConnectionState.Open) Then
             objConnection.Close()
         End If
         FileClose(NumeroFiscale)
+        End Try
 
     End Sub
 
@@ -569,6 +573,7 @@ Partial Public Class SistemaTSRegistratoreCassa
         ' Apre il file cui resituisce il percorso in esame
         NumeroFiscale = FreeFile()
         FileOpen(NumeroFiscale, percorsofile, OpenMode.Input)
+        Try
         If (objConnection.State = ConnectionState.Closed) Then
             objConnection.Open()
         End If
@@ -579,7 +584,7 @@ Partial Public Class SistemaTSRegistratoreCassa
             ' carica il file della lista e converte in array
             Dim array_temp As String() = LineaDelFile.Split(";"c)
 
-            If array_temp.GetLength(0) > 6 AndAlso IsNumeric(array_temp(1)) And IsNumeric(array_temp(0)) And IsNumeric(array_temp(6)) Then
+            If array_temp.GetLength(0) > 6 AndAlso IsNumeric(array_temp(1)) AndAlso IsNumeric(array_temp(0)) AndAlso IsNumeric(array_temp(6)) Then
 
 
                 ValDA = array_temp(0).ToString.Substring(array_temp(0).Length - 3, 3)
@@ -595,11 +600,13 @@ Partial Public Class SistemaTSRegistratoreCassa
                 Dim dataadapter As OleDb.OleDbDataAdapter = comando.ExecuteScalar()
             End If
         Loop
+        Finally
 
         If (objConnection.State = ConnectionState.Open) Then
             objConnection.Close()
         End If
         FileClose(NumeroFiscale)
+        End Try
 
     End Sub
 
@@ -620,6 +627,7 @@ Partial Public Class SistemaTSRegistratoreCassa
         ' Apre il file cui resituisce il percorso in esame
         NumeroFiscale = FreeFile()
         FileOpen(NumeroFiscale, percorsofile, OpenMode.Input)
+        Try
         If (objConnection.State = ConnectionState.Closed) Then
             objConnection.Open()
         End If
@@ -630,7 +638,7 @@ Partial Public Class SistemaTSRegistratoreCassa
             ' carica il file della lista e converte in array
             Dim array_temp As String() = LineaDelFile.Split(";"c)
 
-            If array_temp.GetLength(0) > 6 AndAlso IsNumeric(array_temp(1)) And IsNumeric(array_temp(0)) And IsNumeric(array_temp(6)) Then
+            If array_temp.GetLength(0) > 6 AndAlso IsNumeric(array_temp(1)) AndAlso IsNumeric(array_temp(0)) AndAlso IsNumeric(array_temp(6)) Then
 
 
                 ValDA = array_temp(0).ToString.Substring(array_temp(0).Length - 3, 3)
@@ -646,11 +654,13 @@ Partial Public Class SistemaTSRegistratoreCassa
                 Dim dataadapter As OleDb.OleDbDataAdapter = comando.ExecuteScalar()
             End If
         Loop
+        Finally
 
         If (objConnection.State = ConnectionState.Open) Then
             objConnection.Close()
         End If
         FileClose(NumeroFiscale)
+        End Try
 
     End Sub
 
