@@ -26,6 +26,7 @@ Partial Public Class SistemaTSRegistratoreCassa
         NumeroRiga = 0
         fFileNr1 = FreeFile()
         FileOpen(fFileNr1, percorsofile, OpenMode.Input)
+        Try
 
         If objConnection.State = ConnectionState.Closed Then
             objConnection.Open()
@@ -71,11 +72,13 @@ Partial Public Class SistemaTSRegistratoreCassa
 
         End While
 
+        Finally
         If objConnection.State = ConnectionState.Open Then
             objConnection.Close()
         End If
 
         FileClose(fFileNr1)
+        End Try
     End Sub
 
     Private Sub CaricaFileDaMCTOverGlobe(ByVal file1 As String)
@@ -268,6 +271,7 @@ Partial Public Class SistemaTSRegistratoreCassa
         Dim riga2 As String
         Dim objReader2 As New System.IO.StreamReader(file1)
         riga2 = ""
+        Try
 
         ' The first pass only looks for the device. It stops at the first " DT " line and keeps
         ' its last three characters. If no such line exists, the device stays empty and the
@@ -369,6 +373,7 @@ Partial Public Class SistemaTSRegistratoreCassa
             Dim reader3 As New System.IO.StreamReader(file1)
             Dim riga3 As String
             riga3 = ""
+            Try
 
             Do
                 riga3 = reader3.ReadLine()
@@ -397,7 +402,7 @@ Partial Public Class SistemaTSRegistratoreCassa
                         End If
 
                         ' Only lines that do not begin with a space can supply the invoice date.
-                        If riga3.Contains(":") And riga3.Contains("-") And riga3.Contains("DATA") = False And riga3.Contains("SIGILLO") = False And riga3.Chars(0) <> " " Then
+                        If riga3.Contains(":") AndAlso riga3.Contains("-") AndAlso riga3.Contains("DATA") = False AndAlso riga3.Contains("SIGILLO") = False AndAlso riga3.Chars(0) <> " " Then
                             Data = CDate(riga3.Substring(0, 10))
                         End If
 
@@ -429,9 +434,15 @@ Partial Public Class SistemaTSRegistratoreCassa
                 End If
             Loop Until riga3 Is Nothing
 
-            reader3.Close()
+            Finally
+                reader3.Close()
+            End Try
         End If
-        ImpFattura = 0
+        Finally
+            objReader.Close()
+            objReader2.Close()
+            ImpFattura = 0
+        End Try
 
         If objConnection.State = ConnectionState.Open Then
             objConnection.Close()
@@ -495,6 +506,7 @@ Partial Public Class SistemaTSRegistratoreCassa
 
         Dim objExcel As Object = CreateObject("Excel.Application")
         Dim objWb As Object = objExcel.Workbooks.Open(percorsofile)
+        Try
         Dim objWs As Object = objWb.Worksheets(1)
         objWs.activate()
         Dim FineFoglio As Integer
@@ -515,14 +527,13 @@ Partial Public Class SistemaTSRegistratoreCassa
             Codice = objWs.Cells(RowFoglio, 5).Value
             lancio = True
 
-            ' Column E must not be empty, because Length is read from its value with no prior
-            ' check.
-            If Codice.Length <> 16 Then
+            ' An empty column E gives a length of 0, so the row is skipped.
+            If Len(Codice) <> 16 Then
                 lancio = False
 
             End If
 
-            If Data.ToString.Contains("/") = False Then
+            If Len(NUMDOC) < 10 Then
                 lancio = False
             End If
 
@@ -543,12 +554,14 @@ Partial Public Class SistemaTSRegistratoreCassa
 
         Next
 
+        Finally
         objWb.close()
         objExcel.quit()
 
         If objConnection.State = ConnectionState.Open Then
             objConnection.Close()
         End If
+        End Try
         ContatoreCassaTotale = ProgressBar1.Maximum
         MsgBox("Totale Fatture Inserite  : " & ContatoreInseriti & vbCrLf & "Totale Fatture Già Inserite Manualmente : " & ContatoreStoricoListaVendite & vbCrLf & "Totale Fatture Già Inserite da File : " & ContatoreStoricoTempCassa, MsgBoxStyle.Information)
         ContatoreInseriti = 0
@@ -581,6 +594,7 @@ Partial Public Class SistemaTSRegistratoreCassa
         Dim objReader As New System.IO.StreamReader(file)
         Dim riga As String
         riga = ""
+        Try
 
         Do
 
@@ -641,7 +655,9 @@ Partial Public Class SistemaTSRegistratoreCassa
             End If
         Loop Until riga Is Nothing
 
+        Finally
         objReader.Close()
+        End Try
 
         ' The second pass gives every document the last device found in the first pass, or an
         ' empty value if there was none, in which case nothing is inserted.
