@@ -75,6 +75,7 @@ Partial Public Class SistemaTSRegistratoreCassa
 
 
         objFileStreamReaderTemp = New System.IO.StreamReader(Application.StartupPath & "\XMLMultiploTemp.txt")
+        Try
         RigaTestoTempST = ""
         Do
             RigaTestoTempST = objFileStreamReaderTemp.ReadLine
@@ -144,7 +145,9 @@ Partial Public Class SistemaTSRegistratoreCassa
 
             End If
         Loop While Not RigaTestoTempST Is Nothing
-        objFileStreamReaderTemp.Close()
+        Finally
+            objFileStreamReaderTemp.Close()
+        End Try
 
 
         ' Leaves the shared connection closed, which is the state the other routines check for
@@ -194,6 +197,7 @@ Partial Public Class SistemaTSRegistratoreCassa
 
         objFileStreamReader = New System.IO.StreamReader(file)
         strRigaTesto = ""
+        Try
 
         ' This second reader scans the same file for the device line, while the main reader still
         ' starts from the top.
@@ -276,7 +280,10 @@ Partial Public Class SistemaTSRegistratoreCassa
 
             End If
         Loop While Not strRigaTesto Is Nothing
-        objFileStreamReader.Close()
+        Finally
+            If objFileStreamReaderTemp IsNot Nothing Then objFileStreamReaderTemp.Close()
+            objFileStreamReader.Close()
+        End Try
 
         If objConnection.State = ConnectionState.Open Then
             objConnection.Close()
@@ -509,7 +516,7 @@ Partial Public Class SistemaTSRegistratoreCassa
         End If
 
         If CheckBox33.Checked = True Then
-            QueryRicerca = QueryRicerca & " AND TotaleLMN=" & NumericUpDown7.Value
+            QueryRicerca = QueryRicerca & " AND TotaleLMN=" & NumericUpDown7.Value.ToString(System.Globalization.CultureInfo.InvariantCulture)
         End If
 
 
