@@ -63,6 +63,9 @@ Partial Public Class SistemaTSRegistratoreCassa
                 XX.Write(ret, 0, ret.Length)
                 XX.Close()
 
+                If IO.File.Exists(Application.StartupPath + "\SistemaTS\" & nroProtocollo & ".csv") Then
+                    IO.File.Delete(Application.StartupPath + "\SistemaTS\" & nroProtocollo & ".csv")
+                End If
                 UnZipSystem(Application.StartupPath + "\SistemaTS\" & "Errore-730MEF-prot." & nroProtocollo & ".zip")
                 MessaggioErrore = ""
                 Dim ReadFile As Integer = FreeFile()
@@ -80,7 +83,7 @@ Partial Public Class SistemaTSRegistratoreCassa
 
                         strdatiFile = LineInput(ReadFile).ToString
                         TempD = strdatiFile.Split(";"c)
-                        If CodER <> "" Then
+                        If MessaggioErrore <> "" AndAlso TempD(0) = CodFiscP Then
                             MessaggioErrore += " - "
                         End If
 
