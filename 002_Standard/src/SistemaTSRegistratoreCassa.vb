@@ -82,6 +82,7 @@ Partial Public Class SistemaTSRegistratoreCassa
             End If
 
         Catch ex As Exception
+            Try
             ' A failed query can leave the connection open. Checking State first keeps Open from
             ' being called on a connection that is already open, which OleDbConnection rejects
             ' with InvalidOperationException.
@@ -105,6 +106,10 @@ Partial Public Class SistemaTSRegistratoreCassa
             If MyMDBConn.State = ConnectionState.Open Then
                 MyMDBConn.Close()
             End If
+            Catch
+            Finally
+                MyMDBConn.Close()
+            End Try
         End Try
     End Sub
 
@@ -136,6 +141,7 @@ Partial Public Class SistemaTSRegistratoreCassa
             End If
 
         Catch ex As Exception
+            Try
             If MyMDBConn.State = ConnectionState.Closed Then
                 MyMDBConn.Open()
             End If
@@ -154,6 +160,10 @@ Partial Public Class SistemaTSRegistratoreCassa
             If MyMDBConn.State = ConnectionState.Open Then
                 MyMDBConn.Close()
             End If
+            Catch
+            Finally
+                MyMDBConn.Close()
+            End Try
         End Try
     End Sub
 
@@ -185,6 +195,7 @@ Partial Public Class SistemaTSRegistratoreCassa
             End If
 
         Catch ex As Exception
+            Try
             If MyMDBConn.State = ConnectionState.Closed Then
                 MyMDBConn.Open()
             End If
@@ -201,6 +212,10 @@ Partial Public Class SistemaTSRegistratoreCassa
             If MyMDBConn.State = ConnectionState.Open Then
                 MyMDBConn.Close()
             End If
+            Catch
+            Finally
+                MyMDBConn.Close()
+            End Try
         End Try
     End Sub
 
@@ -232,6 +247,7 @@ Partial Public Class SistemaTSRegistratoreCassa
             End If
 
         Catch ex As Exception
+            Try
             If MyMDBConn.State = ConnectionState.Closed Then
                 MyMDBConn.Open()
             End If
@@ -248,6 +264,10 @@ Partial Public Class SistemaTSRegistratoreCassa
             If MyMDBConn.State = ConnectionState.Open Then
                 MyMDBConn.Close()
             End If
+            Catch
+            Finally
+                MyMDBConn.Close()
+            End Try
         End Try
     End Sub
 
@@ -279,6 +299,7 @@ Partial Public Class SistemaTSRegistratoreCassa
             End If
 
         Catch ex As Exception
+            Try
             If MyMDBConn.State = ConnectionState.Closed Then
                 MyMDBConn.Open()
             End If
@@ -295,6 +316,10 @@ Partial Public Class SistemaTSRegistratoreCassa
             If MyMDBConn.State = ConnectionState.Open Then
                 MyMDBConn.Close()
             End If
+            Catch
+            Finally
+                MyMDBConn.Close()
+            End Try
         End Try
     End Sub
 
@@ -329,11 +354,12 @@ Partial Public Class SistemaTSRegistratoreCassa
         RiempiComboCasse()
         CaricaCassa()
 
-        ' AutoScroll is enabled before the bars are adjusted. The vertical bar is then forced
+        ' AutoScroll is enabled after the bars are adjusted. The vertical bar is forced
         ' visible and the horizontal one hidden, so the panel scrolls only vertically.
-        Panel23.AutoScroll = True
+        Panel23.AutoScroll = False
         Panel23.VerticalScroll.Visible = True
         Panel23.HorizontalScroll.Visible = False
+        Panel23.AutoScroll = True
 
 
     End Sub
