@@ -246,6 +246,7 @@ Partial Public Class SistemaTSUtility
 
                 xlWorkBook.close()
                 xlBook.quit()
+                xlBook = Nothing
 
                 Dim D As String = ""
                 Dim AD As String = ""
@@ -286,6 +287,11 @@ Partial Public Class SistemaTSUtility
                 ProgressBar4.Value = 0
 
             Catch ex As Exception
+                If xlBook IsNot Nothing Then
+                    xlBook.Workbooks.Close()
+                    xlBook.quit()
+                    xlBook = Nothing
+                End If
                 MsgBox(ex.ToString, MsgBoxStyle.Critical)
             End Try
 
