@@ -367,7 +367,7 @@ Fine:
             CheckBox2.Text = "Codice Regione " & RecuperoStringa(TextBox46.Text.ToUpper, "<CODICEREGIONE>", "</CODICEREGIONE>")
             ' The stored code is upper-cased because the extracted value comes from upper-cased
             ' text.
-            If CodRegione.ToUpper = RecuperoStringa(TextBox46.Text.ToUpper, "<CODICEREGIONE>", "</CODICEREGIONE>") Then
+            If CodRegione IsNot Nothing AndAlso CodRegione.ToUpper = RecuperoStringa(TextBox46.Text.ToUpper, "<CODICEREGIONE>", "</CODICEREGIONE>") Then
                 CheckBox2.Checked = True
                 CheckBox2.ForeColor = Color.Blue
             Else
@@ -376,7 +376,7 @@ Fine:
             End If
 
             CheckBox3.Text = "Codice ASL " & RecuperoStringa(TextBox46.Text.ToUpper, "<CODICEASL>", "</CODICEASL>")
-            If CodASL.ToUpper = RecuperoStringa(TextBox46.Text.ToUpper, "<CODICEASL>", "</CODICEASL>") Then
+            If CodASL IsNot Nothing AndAlso CodASL.ToUpper = RecuperoStringa(TextBox46.Text.ToUpper, "<CODICEASL>", "</CODICEASL>") Then
                 CheckBox3.Checked = True
                 CheckBox3.ForeColor = Color.Blue
             Else
@@ -385,7 +385,7 @@ Fine:
             End If
 
             CheckBox8.Text = "Codice SSA " & RecuperoStringa(TextBox46.Text.ToUpper, "<CODICESSA>", "</CODICESSA>")
-            If CodSSA.ToUpper = RecuperoStringa(TextBox46.Text.ToUpper, "<CODICESSA>", "</CODICESSA>") Then
+            If CodSSA IsNot Nothing AndAlso CodSSA.ToUpper = RecuperoStringa(TextBox46.Text.ToUpper, "<CODICESSA>", "</CODICESSA>") Then
                 CheckBox8.Checked = True
                 CheckBox8.ForeColor = Color.Blue
             Else
@@ -394,7 +394,7 @@ Fine:
             End If
 
             CheckBox10.Text = "P.Iva " & RecuperoStringa(TextBox46.Text.ToUpper, "<PIVA>", "</PIVA>")
-            If PivaP.ToUpper = RecuperoStringa(TextBox46.Text.ToUpper, "<PIVA>", "</PIVA>") Then
+            If PivaP IsNot Nothing AndAlso PivaP.ToUpper = RecuperoStringa(TextBox46.Text.ToUpper, "<PIVA>", "</PIVA>") Then
                 CheckBox10.Checked = True
                 CheckBox10.ForeColor = Color.Blue
             Else
@@ -655,7 +655,7 @@ Fine:
                                      New Object() {CheckBox38, "Codice SSA", "CODICESSA", CodSSA}, New Object() {CheckBox39, "P.Iva", "PIVA", PivaP}}
             Dim Valore As String = RecuperoStringa(testo, "<" & Dato(2) & ">", "</" & Dato(2) & ">")
             Dato(0).Text = Dato(1) & " " & Valore
-            Dato(0).Checked = Dato(3).ToUpper = Valore
+            Dato(0).Checked = Dato(3) IsNot Nothing AndAlso Dato(3).ToUpper = Valore
             Dato(0).ForeColor = If(Dato(0).Checked, Color.Blue, Color.Red)
         Next
         Label102.Text = "Operazione " & RecuperoStringa(testo, "<FLAGOPERAZIONE>", "</FLAGOPERAZIONE>")
