@@ -105,6 +105,8 @@ Public Class SistemaTSdati
 
 ErrHandle:
         If Err.Number <> 0 Then
+            If objDR2 IsNot Nothing AndAlso Not objDR2.IsClosed Then objDR2.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbNewLine & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim path As String = Application.StartupPath & "\Error.log"
             File.AppendAllText(path, DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & Now.Hour & ":" & Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbNewLine)
@@ -157,6 +159,8 @@ ErrHandle:
 
 ErrHandle:
         If Err.Number <> 0 Then
+            If objDR2 IsNot Nothing AndAlso Not objDR2.IsClosed Then objDR2.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbNewLine & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim path As String = Application.StartupPath & "\Error.log"
             File.AppendAllText(path, DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & Now.Hour & ":" & Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbNewLine)
@@ -165,7 +169,6 @@ ErrHandle:
 
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
         salva()
-        riempicampi()
     End Sub
 
     Private Sub salva()
@@ -217,9 +220,19 @@ ErrHandle:
         TextBox8.Text = TextBox8.Text.Replace("''", "'")
 
         MsgBox("Dati salvati.")
+        riempicampi()
 
 ErrHandle:
         If Err.Number <> 0 Then
+            TextBox1.Text = TextBox1.Text.Replace("''", "'")
+            TextBox2.Text = TextBox2.Text.Replace("''", "'")
+            TextBox3.Text = TextBox3.Text.Replace("''", "'")
+            TextBox4.Text = TextBox4.Text.Replace("''", "'")
+            TextBox5.Text = TextBox5.Text.Replace("''", "'")
+            TextBox6.Text = TextBox6.Text.Replace("''", "'")
+            TextBox7.Text = TextBox7.Text.Replace("''", "'")
+            TextBox8.Text = TextBox8.Text.Replace("''", "'")
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbNewLine & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim path As String = Application.StartupPath & "\Error.log"
             File.AppendAllText(path, DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & Now.Hour & ":" & Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbNewLine)
@@ -323,7 +336,11 @@ ErrHandle:
                     "OptAA=" & AA & ""
 
         objCmdSql = New OleDbCommand(stSQL, objConnection)
-        objAdapter = objCmdSql.ExecuteScalar
+        ' With the table still empty the row is added first, then the update writes it.
+        If objCmdSql.ExecuteNonQuery() = 0 Then
+            Call New OleDbCommand("INSERT INTO SistemaTSOpzioni (OptTK) VALUES (0)", objConnection).ExecuteNonQuery()
+            objCmdSql.ExecuteNonQuery()
+        End If
 
         If objConnection.State = ConnectionState.Open Then
             objConnection.Close()
