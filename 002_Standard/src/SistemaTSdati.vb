@@ -84,6 +84,9 @@ Public Class SistemaTSdati
 
 L0:
         If Err.Number <> 0 Then
+            If objReader IsNot Nothing AndAlso Not objReader.IsClosed Then objReader.Close()
+            If objReader1 IsNot Nothing AndAlso Not objReader1.IsClosed Then objReader1.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" + Str$(Err.Number) + " in Form " + Me.Name.ToString + vbNewLine + "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim sLogFile As String = Application.StartupPath & "\Error.log"
             Dim txtnow() As String = {DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & (Err.Description & vbNewLine)}
@@ -135,6 +138,9 @@ L0:
 
 L0:
         If Err.Number <> 0 Then
+            If objReader IsNot Nothing AndAlso Not objReader.IsClosed Then objReader.Close()
+            If objReader1 IsNot Nothing AndAlso Not objReader1.IsClosed Then objReader1.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" + Str$(Err.Number) + " in Form " + Me.Name.ToString + vbNewLine + "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim sLogFile As String = Application.StartupPath & "\Error.log"
             Dim txtnow() As String = {DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & (Err.Description & vbNewLine)}
@@ -145,7 +151,6 @@ L0:
 
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
         salva()
-        riempicampi()
     End Sub
     Private Sub salva()
         On Error GoTo L0
@@ -183,8 +188,10 @@ L0:
         End If
 
         MsgBox("Dati salvati.")
+        riempicampi()
 L0:
         If Err.Number <> 0 Then
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" + Str$(Err.Number) + " in Form " + Me.Name.ToString + vbNewLine + "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim sLogFile As String = Application.StartupPath & "\Error.log"
             Dim txtnow() As String = {DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & (Err.Description & vbNewLine)}
@@ -238,7 +245,11 @@ L0:
         Dim strSQL As String
         strSQL = "UPDATE SistemaTSOpzioni SET OptTK=" & OptTK & ",OptFC=" & OptFC & ",OptFV=" & OptFV & ",OptSV=" & OptSV & ",OptSP=" & OptSP & ",OptAD=" & OptAD & ",OptAS=" & OptAS & ",OptSR=" & OptSR & ",OptCT=" & OptCT & ",OptPI=" & OptPI & ",OptIC=" & OptIC & ",OptAA=" & OptAA & ""
         Dim objcmd As New OleDbCommand(strSQL, objConnection)
-        Dim objreader As OleDbDataAdapter = objcmd.ExecuteScalar()
+        ' With the table still empty the row is added first, then the update writes it.
+        If objcmd.ExecuteNonQuery() = 0 Then
+            Call New OleDbCommand("INSERT INTO SistemaTSOpzioni (OptTK) VALUES (0)", objConnection).ExecuteNonQuery()
+            objcmd.ExecuteNonQuery()
+        End If
 
         If objConnection.State = ConnectionState.Open Then
             objConnection.Close()
