@@ -10,10 +10,11 @@ Partial Public Class SituazionePagamenti
         If objConnection.State = ConnectionState.Closed Then objConnection.Open()
         Dim strSQL As String
         Dim objCommand As OleDb.OleDbCommand
-        Dim objReader As OleDb.OleDbDataReader
+        Dim objReader As OleDb.OleDbDataReader = Nothing
         Dim dato As Integer
         Dim Dataprov As Date
         Dim Dataprov2 As Date
+        Try
         DataGridView4.Rows.Clear()
         strSQL = "SELECT count(*) FROM Scadenzario WHERE Cliente=" & ID & ""
         objCommand = New OleDb.OleDbCommand(strSQL, objConnection)
@@ -52,7 +53,7 @@ Partial Public Class SituazionePagamenti
                 DataGridView4.Rows(i).Cells(4).Value = objReader.Item(6).ToString & objReader.Item(7).ToString & objReader.Item(8).ToString & objReader.Item(9).ToString
 
                 ' Only "S" in field 11 makes the whole row green. Any other value makes it red.
-                If objReader.Item(11) = "S" Then
+                If objReader.Item(11).ToString = "S" Then
                     For clmnIdx As Integer = 0 To 4
                         DataGridView4(clmnIdx, i).Style.ForeColor = Color.Green
                     Next
@@ -66,7 +67,10 @@ Partial Public Class SituazionePagamenti
         Else
             Label5.Text = "Nessun elemento trovato"
         End If
+        Finally
+        If objReader IsNot Nothing AndAlso Not objReader.IsClosed Then objReader.Close()
         If objConnection.State = ConnectionState.Open Then objConnection.Close()
+        End Try
     End Sub
 
 
