@@ -37,6 +37,7 @@ Public Class SituazionePagamenti
     ''' </summary>
     Private Sub riempilista()
         DataGridView4.Rows.Clear()
+        Button6.Enabled = False
         If objConnection.State = ConnectionState.Closed Then objConnection.Open()
         Dim SQL As String
         Dim cmd As OleDb.OleDbCommand
@@ -78,7 +79,7 @@ Public Class SituazionePagamenti
                 appoEuro = dr2(6).ToString + dr2(7).ToString + dr2(8).ToString + dr2(9).ToString
                 DataGridView4.Rows(i).Cells(4).Value = appoEuro
                 ' "S" marks a paid entry, shown in green. Anything else is shown in red.
-                If dr2(11) = "S" Then
+                If dr2(11).ToString = "S" Then
                     For ii = 0 To 4
                         DataGridView4(ii, i).Style.ForeColor = Color.Green
                     Next
@@ -152,6 +153,7 @@ errore2:
     End Sub
 
     Private Sub salvanuovo()
+        On Error GoTo Err
         Dim cmd As OleDb.OleDbCommand
         Dim myDa As OleDb.OleDbDataAdapter
         Dim Sql As String
@@ -239,6 +241,7 @@ errore2:
         End If
 Err: 
         If Err.Number <> 0 Then
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim FILE_NAME As String = Application.StartupPath & "\Error.log"
             File.AppendAllText(FILE_NAME, Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
@@ -455,6 +458,8 @@ Err: If Err.Number <> 0 Then
             End If
         Else
             modifica()
+            cancella()
+            Button1.Enabled = True
         End If
         riempilista()
         aggiornacheckscheda()
