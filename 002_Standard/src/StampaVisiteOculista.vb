@@ -87,6 +87,7 @@ Public Class StampaVisiteOculista
         Next
         NumPagParziale = 0
         ' A new dialog each time, bound to the same PrintDocument1.
+        If PrintPreviewDialog1 IsNot Nothing Then PrintPreviewDialog1.Dispose()
         PrintPreviewDialog1 = New PrintPreviewDialog
         PrintPreviewDialog1.Document = PrintDocument1
         ' An empty Principale.TextBox8 leaves the printer settings of PrintDocument1 as they are.
@@ -176,7 +177,9 @@ Public Class StampaVisiteOculista
                     If File.Exists(logo) Then
                         ' The logo is stretched into a fixed 200x100 box at (300, 50) whatever its
                         ' proportions. A path that does not exist leaves that area empty.
-                        e.Graphics.DrawImage(Image.FromFile(logo), 300, 50, 200, 100)
+                        Dim imgLogo As Image = Image.FromFile(logo)
+                        e.Graphics.DrawImage(imgLogo, 300, 50, 200, 100)
+                        imgLogo.Dispose()
                     End If
                     If drC(1).ToString <> "" Then
                         Riga = drC(1).ToString
@@ -238,6 +241,7 @@ Public Class StampaVisiteOculista
                         Riga = drC(9).ToString
                         e.Graphics.DrawString(Riga, font1, Brushes.Black, 400 - (Riga.Length * 8) / 2, 240)
                     End If
+                    drC.Close()
                 End If
 
                 ' Int() turns the text into a number before it goes into the SQL text, so only an
@@ -304,8 +308,9 @@ Public Class StampaVisiteOculista
                 End If
                 e.Graphics.DrawLine(Pens.Blue, y4x, y5x, xEndX, xEndY)
 
-                ' Left-eye axis with the same fallback order. If a conversion fails here, x1 still
-                ' holds the right-eye value.
+                ' Left-eye axis with the same fallback order. x1 is cleared first, so a failed
+                ' conversion here leaves it at 0.
+                x1 = 0
                 x1 = SchedaPaziente.TextBoxLPR_Asse_L_OS.Text.Replace(".", ",")
                 If x1 = 0 Then x1 = SchedaPaziente.TextBoxLPR_Asse_M_OS.Text.Replace(".", ",")
                 If x1 = 0 Then x1 = SchedaPaziente.TextBoxLPR_Asse_V_OS.Text.Replace(".", ",")
@@ -488,6 +493,7 @@ Public Class StampaVisiteOculista
                     Riga = "Sig. " & Dr3(2).ToString & " " & Dr3(3).ToString
                 End If
                 e.Graphics.DrawString(Riga, fontB, Brushes.Black, 50, 100)
+                Dr3.Close()
                 ' The date comes from this form's picker, not from the patient form as on the
                 ' other pages.
                 Riga = "DATA " & Me.DateTimePickerStampaVisitaOrtottica.Value.Date.ToString.Substring(0, 10)
@@ -507,7 +513,9 @@ Public Class StampaVisiteOculista
                     Dim logo As String
                     logo = drC(10)
                     If File.Exists(logo) Then
-                        e.Graphics.DrawImage(Image.FromFile(logo), 300, 30, 200, 100)
+                        Dim imgLogo As Image = Image.FromFile(logo)
+                        e.Graphics.DrawImage(imgLogo, 300, 30, 200, 100)
+                        imgLogo.Dispose()
                     End If
                     Riga = ""
                     If drC(1).ToString <> "" Then
@@ -555,6 +563,7 @@ Public Class StampaVisiteOculista
                     ' On this page the letterhead is one line at the foot of the page (y = 1140),
                     ' with parts separated by a trailing space. It is neither centred nor wrapped.
                     e.Graphics.DrawString(Riga, font1, Brushes.Black, 10, 1140)
+                    drC.Close()
 
 
                 End If
@@ -754,7 +763,9 @@ Public Class StampaVisiteOculista
                     Dim logo As String
                     logo = drC(10)
                     If File.Exists(logo) Then
-                        e.Graphics.DrawImage(Image.FromFile(logo), 300, 50, 200, 100)
+                        Dim imgLogo As Image = Image.FromFile(logo)
+                        e.Graphics.DrawImage(imgLogo, 300, 50, 200, 100)
+                        imgLogo.Dispose()
                     End If
                     If drC(1).ToString <> "" Then
                         Riga = drC(1).ToString
@@ -809,6 +820,7 @@ Public Class StampaVisiteOculista
                         Riga = drC(9).ToString
                         e.Graphics.DrawString(Riga, font1, Brushes.Black, 400 - (Riga.Length * 8) / 2, 240)
                     End If
+                    drC.Close()
                 End If
                 IDCliente = Int(SchedaPaziente.TextBoxIDCliente.Text)
                 sql = "SELECT * FROM Anagrafica WHERE ID=" & IDCliente & ""
@@ -823,6 +835,7 @@ Public Class StampaVisiteOculista
                     Riga = "Sig. " & dr3(2).ToString & " " & dr3(3).ToString
                 End If
                 e.Graphics.DrawString(Riga, fontB, Brushes.Black, 50, 260)
+                dr3.Close()
                 ' Printed without the Substring cut used on the other pages, so the time part of
                 ' the date string is included.
                 e.Graphics.DrawString("Data " & SchedaPaziente.DateTimePickerConclusioni.Value.Date.ToString, fontB, Brushes.Black, 600, 260)
@@ -982,7 +995,9 @@ Public Class StampaVisiteOculista
                     Dim logo As String
                     logo = drC(10)
                     If File.Exists(logo) Then
-                        e.Graphics.DrawImage(Image.FromFile(logo), 300, 50, 200, 100)
+                        Dim imgLogo As Image = Image.FromFile(logo)
+                        e.Graphics.DrawImage(imgLogo, 300, 50, 200, 100)
+                        imgLogo.Dispose()
                     End If
                     If drC(1).ToString <> "" Then
                         Riga = drC(1).ToString
@@ -1037,6 +1052,7 @@ Public Class StampaVisiteOculista
                         Riga = drC(9).ToString
                         e.Graphics.DrawString(Riga, font1, Brushes.Black, 400 - (Riga.Length * 8) / 2, 240)
                     End If
+                    drC.Close()
                 End If
                 ' Centred with the same 8-units-per-character rule: 21 characters give 400 - 84 =
                 ' 316.
@@ -1059,6 +1075,7 @@ Public Class StampaVisiteOculista
                 ' Column 5 of Anagrafica, cut to 10 characters, with the same culture dependence
                 ' as the page dates.
                 Riga = "Data di nascita: " & dr3.Item(5).ToString.Substring(0, 10)
+                dr3.Close()
                 e.Graphics.DrawString(Riga, font1, Brushes.Black, 50, 320)
 
                 ' The "Lenti in uso" heading checks only the distance (L) fields of both eyes. The
@@ -1161,6 +1178,7 @@ Public Class StampaVisiteOculista
         ' wrong index.
         If NumPagParziale = NumPagine - 1 Then
             e.HasMorePages = False
+            objConnection.Close()
 
             NumPagParziale = 0
             NumPagine = 0
@@ -1181,6 +1199,8 @@ Public Class StampaVisiteOculista
             e.HasMorePages = True
             NumPagParziale = NumPagParziale + 1
         End If
+        font1.Dispose()
+        fontB.Dispose()
 
     End Sub
     ''' <summary>
@@ -1241,6 +1261,7 @@ Public Class StampaVisiteOculista
         Next
         ' Prints the last, unfinished line. For an empty Testo this draws an empty string.
         e.Graphics.DrawString(Riga, font1, PenP, Xini, Y1)
+        font1.Dispose()
     End Sub
     ''' <summary>
     ''' Turns exactly "0.00" into "----" and exactly "0" into "---". Any other text, such as "0,00",
