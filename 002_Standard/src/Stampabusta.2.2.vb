@@ -26,6 +26,7 @@ Partial Public Class Stampabusta
             DataGridView1.Item(5, ii).Value = objRetDati.Item(0) & " " & objRetDati.Item(1)
             objRetDati.Close()
         Catch ex As Exception
+            If objRetDati IsNot Nothing AndAlso Not objRetDati.IsClosed Then objRetDati.Close()
             DataGridView1.Item(5, ii).Value = "Sconosciuto"
         End Try
         ' prendo il modello della montatura
@@ -38,6 +39,7 @@ Partial Public Class Stampabusta
             DataGridView1.Item(8, ii).Value = objRetDati.Item(0)
             objRetDati.Close()
         Catch ex As Exception
+            If objRetDati IsNot Nothing AndAlso Not objRetDati.IsClosed Then objRetDati.Close()
             DataGridView1.Item(8, ii).Value = "Sconosciuta"
         End Try
         ' prendo il tipo di lente DX
@@ -50,6 +52,7 @@ Partial Public Class Stampabusta
             DataGridView1.Item(10, ii).Value = objRetDati.Item(0)
             objRetDati.Close()
         Catch ex As Exception
+            If objRetDati IsNot Nothing AndAlso Not objRetDati.IsClosed Then objRetDati.Close()
             DataGridView1.Item(10, ii).Value = "Sconosciuta"
         End Try
         ' prendo il tipo di lente SX
@@ -62,6 +65,7 @@ Partial Public Class Stampabusta
             DataGridView1.Item(12, ii).Value = objRetDati.Item(0)
             objRetDati.Close()
         Catch ex As Exception
+            If objRetDati IsNot Nothing AndAlso Not objRetDati.IsClosed Then objRetDati.Close()
             DataGridView1.Item(12, ii).Value = "Sconosciuta"
         End Try
     End Sub
