@@ -60,9 +60,9 @@ Partial Public Class Stampabusta
                     ' OD is the first non-zero axis in the order AsseDL, AsseDM, AsseDV, which are
                     ' columns 2, 5 and 8 of the query. If all three are 0, OD is 0. The string is
                     ' compared to 0 numerically through late binding.
-                    If rag.Item(2).ToString = 0 Then
-                        If rag.Item(5).ToString = 0 Then
-                            If rag.Item(8).ToString = 0 Then OD = 0 Else OD = rag.Item(8).ToString
+                    If rag.Item(2).ToString = "" OrElse rag.Item(2).ToString = 0 Then
+                        If rag.Item(5).ToString = "" OrElse rag.Item(5).ToString = 0 Then
+                            If rag.Item(8).ToString = "" OrElse rag.Item(8).ToString = 0 Then OD = 0 Else OD = rag.Item(8).ToString
                         Else
                             OD = rag.Item(5).ToString
                         End If
@@ -71,9 +71,9 @@ Partial Public Class Stampabusta
                     End If
                     ' The same fallback applies for OS, using AsseSL, AsseSM and AsseSV (columns
                     ' 11, 14 and 17).
-                    If rag.Item(11).ToString = 0 Then
-                        If rag.Item(14).ToString = 0 Then
-                            If rag.Item(17).ToString = 0 Then OS = 0 Else OS = rag.Item(17).ToString
+                    If rag.Item(11).ToString = "" OrElse rag.Item(11).ToString = 0 Then
+                        If rag.Item(14).ToString = "" OrElse rag.Item(14).ToString = 0 Then
+                            If rag.Item(17).ToString = "" OrElse rag.Item(17).ToString = 0 Then OS = 0 Else OS = rag.Item(17).ToString
                         Else
                             OS = rag.Item(14).ToString
                         End If
@@ -81,30 +81,30 @@ Partial Public Class Stampabusta
                         OS = rag.Item(11).ToString
                     End If
                     'YES QUESTI CONTROLLI TENIALI SEMPRE! 
-                    AD = rag.Item(0)
-                    AD1 = rag.Item(1)
-                    AD2 = rag.Item(2)
-                    bf = rag.Item(3)
-                    bfprism = rag.Item(4)
-                    bc = rag.Item(5)
-                    bc1 = rag.Item(6)
-                    bc2 = rag.Item(7)
-                    ba = rag.Item(8)
-                    ba1 = rag.Item(9)
-                    ba2 = rag.Item(10)
-                    BH = rag.Item(11)
-                    bhp = rag.Item(12)
-                    bha = rag.Item(13)
-                    bhadprism = rag.Item(14)
-                    BV = rag.Item(15)
-                    bvp = rag.Item(16)
-                    bva = rag.Item(17)
-                    bvadprism = rag.Item(18)
-                    bcprism = rag.Item(19)
-                    bcadprism = rag.Item(20)
-                    bAtt = rag.Item(21)
-                    bAttPrism = rag.Item(22)
-                    bAdd = rag.Item(23)
+                    AD = rag.Item(0).ToString
+                    AD1 = rag.Item(1).ToString
+                    AD2 = rag.Item(2).ToString
+                    bf = rag.Item(3).ToString
+                    bfprism = rag.Item(4).ToString
+                    bc = rag.Item(5).ToString
+                    bc1 = rag.Item(6).ToString
+                    bc2 = rag.Item(7).ToString
+                    ba = rag.Item(8).ToString
+                    ba1 = rag.Item(9).ToString
+                    ba2 = rag.Item(10).ToString
+                    BH = rag.Item(11).ToString
+                    bhp = rag.Item(12).ToString
+                    bha = rag.Item(13).ToString
+                    bhadprism = rag.Item(14).ToString
+                    BV = rag.Item(15).ToString
+                    bvp = rag.Item(16).ToString
+                    bva = rag.Item(17).ToString
+                    bvadprism = rag.Item(18).ToString
+                    bcprism = rag.Item(19).ToString
+                    bcadprism = rag.Item(20).ToString
+                    bAtt = rag.Item(21).ToString
+                    bAttPrism = rag.Item(22).ToString
+                    bAdd = rag.Item(23).ToString
                     ' OSX and OSY are the stored position that is compared with the position
                     ' computed from OS below. When no Visite row exists, they stay 0.
                     bhpFinale = rag.Item(24)
@@ -373,7 +373,7 @@ Partial Public Class Stampabusta
         End Try
         ' A collection is scheduled only when the total exceeds the amount in TextBox11. For
         ' example, a total of 150 against 50 schedules one.
-        If DaPagare > (TextBox11.Text * 1) Then
+        If DaPagare > If(TextBox11.Text.Trim = "", 0, TextBox11.Text * 1) Then
             'cerca id
             sql = "SELECT MAX(ID) FROM Table08 WHERE 1"
             Dim ComandoID As New OleDb.OleDbCommand(sql, objConnection)
@@ -404,7 +404,7 @@ Partial Public Class Stampabusta
             ' The entry is set at hour 9 with 'Acconto' and 'Riscossione'. It is linked to the
             ' customer number Val(TextBox1) and to the new envelope ID.
             sql = "INSERT INTO Scadenzario (Data,Orario,Campo1,Campo2,Campo3,Nota1,Nota2,Nota3,Nota4,Datainserimento,Campo4,Campo5,Campo6,Cliente,Buste) VALUES " _
-            & "(#" & data & "#,9,'" & utente & "','Acconto','','Busta in lavorazione (Acconto:€" & TextBox11.Text.Replace("'", "''") & ")','','','',#" & Arrayappoggio(0) & "#,'" _
+            & "(#" & data & "#,9,'" & utente & "','Acconto','','Busta in lavorazione (Acconto:€" & TextBox11.Text.Replace("'", "''") & ")','','','',#" & DateTimePicker1.Value.Month & "/" & DateTimePicker1.Value.Day & "/" & DateTimePicker1.Value.Year & "#,'" _
             & ComboBox1.Text.Replace("'", "''") & "','Riscossione',''," & Val(TextBox1.Text) & "," & idBusta & ")"
             Dim ComandoSca As New OleDb.OleDbCommand(sql, objConnection)
             Dim AdapterSca As OleDbDataAdapter
