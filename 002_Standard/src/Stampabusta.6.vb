@@ -101,7 +101,9 @@ Partial Public Class Stampabusta
             ' the left in bold.
             logo = read(10)
             If File.Exists(logo) Then
-                e.Graphics.DrawImage(Image.FromFile(logo), 50 + d, 35, 100, 50)
+                Dim imgLogo As Image = Image.FromFile(logo)
+                e.Graphics.DrawImage(imgLogo, 50 + d, 35, 100, 50)
+                imgLogo.Dispose()
                 cli = read(1).ToString()
                 e.Graphics.DrawString(cli, font, Brushes.Black, 155 + d, 35)
                 cli = "" & read(2).ToString & " N° " & read(3).ToString & " " & read(5).ToString & ""
@@ -243,12 +245,12 @@ Partial Public Class Stampabusta
                 VasseDX = read(15)
                 Tipovcilindro = read(16)
                 Choleocb = read(17)
-                Tipovasse = read(18)
+                Tipovasse = read(20)
                 distanzaSXlontano = read(19)
-                Choleoche = read(20)
-                Larr_sx_dx = read(21)
+                Choleoche = read(18)
+                Larr_sx_dx = read(23)
                 Varr_sx_dx = read(22)
-                HHH = read(23)
+                HHH = read(21)
                 ' OSX and OSY are kept as whole numbers so they can be matched exactly against the
                 ' unscaled axis point below.
                 cholline = read(24)
@@ -297,7 +299,7 @@ Partial Public Class Stampabusta
             ' ends at (154, 170), straight up, and axis 0 ends at (249, 267), to the right.
             Dim ax As Integer = Int(83 + (yy * 80)) * 1.19 + 55
             Dim by As Integer = Int(88 - (xx * 88)) * 1.1 + 170
-            If ax = 0 Then
+            If asseSX = 0 Then
                 ax = 154
                 by = 267
             End If
@@ -429,8 +431,8 @@ Partial Public Class Stampabusta
             End If
         Else
 
-            e.Graphics.DrawImage(SchedaCliente.PictureBox6.Image, 55 + d, 170, 195 + d, 105)
-            e.Graphics.DrawImage(SchedaCliente.PictureBox7.Image, 260 + d, 170, 195 + d, 105)
+            e.Graphics.DrawImage(SchedaCliente.PictureBox6.Image, 55 + d, 170, 195, 105)
+            e.Graphics.DrawImage(SchedaCliente.PictureBox7.Image, 260 + d, 170, 195, 105)
 
             e.Graphics.DrawString("DI (L) DX:____ ; SX:____", fontLabel, Brushes.Black, 50 + d, 280)
             e.Graphics.DrawString("DI (V) DX:____ ; SX:____", fontLabel, Brushes.Black, 260 + d, 280)
@@ -648,12 +650,12 @@ Partial Public Class Stampabusta
             ' the padding above expects a comma as the decimal separator. If any box fails to
             ' convert, the statement is skipped and totale stays 0.
             Dim totale As Double = ((TextBox6.Text * 1) + (TextBox7.Text * 1) + (TextBox8.Text * 1) + (TextBox9.Text * 1) + (TextBox10.Text * 1))
-            ' The total's text is cut to one digit after the comma before the padding test. So
-            ' 123,5 prints as "123,50" and a whole 120 prints as "120,00".
+            ' The total is padded to two decimals. So 123,5 prints as "123,50", 120,55 as it is
+            ' and a whole 120 prints as "120,00".
             If UBound(Split((totale * 1), ",")) = 1 Then
 
 
-                If (totale * 1).ToString.Substring(0, ((totale * 1).ToString.IndexOf(",") + 2)).LastIndexOf(",") = (totale * 1).ToString.Substring(0, ((totale * 1).ToString.IndexOf(",") + 2)).Length - 2 Then
+                If (totale * 1).ToString.LastIndexOf(",") = (totale * 1).ToString.Length - 2 Then
 
                     H = "0"
                 Else
@@ -691,7 +693,7 @@ Partial Public Class Stampabusta
             If UBound(Split((totale - (TextBox11.Text * 1)), ",")) = 1 Then
 
 
-                If (totale - (TextBox11.Text * 1)).ToString.Substring(0, ((totale - (TextBox11.Text * 1)).ToString.IndexOf(",") + 2)).LastIndexOf(",") = (totale - (TextBox11.Text * 1)).ToString.Substring(0, ((totale - (TextBox11.Text * 1)).ToString.IndexOf(",") + 2)).Length - 2 Then
+                If (totale - (TextBox11.Text * 1)).ToString.LastIndexOf(",") = (totale - (TextBox11.Text * 1)).ToString.Length - 2 Then
 
                     H = "0"
                 Else
@@ -739,5 +741,10 @@ Partial Public Class Stampabusta
         End If
 
 
+        font.Dispose()
+        fontLabel.Dispose()
+        fontNastro.Dispose()
+        fontBig.Dispose()
+        fontVerticale.Dispose()
     End Sub
 End Class
