@@ -167,15 +167,16 @@ Partial Public Class Stampabusta
 
             Dim myReader3 As OleDbDataReader
             myReader3 = cmd3.ExecuteReader
+            Try
             For ii = 0 To rowCount - 1
                 myReader3.Read()
                 DataGridView1.Rows.Add(1)
                 DataGridView1(0, ii).Value = myReader3.Item(0)
                 DataGridView1(1, ii).Value = myReader3.Item(1)
                 DataGridView1(2, ii).Value = myReader3.Item(2)
-                ' Keeps the first 10 characters of the date text. A shorter or empty text makes
-                ' Substring throw here.
-                DataGridView1(3, ii).Value = myReader3.Item(3).ToString.Substring(0, 10)
+                ' Keeps the first 10 characters of the date text. A shorter or empty text is
+                ' shown as it is.
+                DataGridView1(3, ii).Value = Strings.Left(myReader3.Item(3).ToString, 10)
                 DataGridView1(4, ii).Value = myReader3.Item(4)
                 DataGridView1(6, ii).Value = myReader3.Item(5)
                 DataGridView1(7, ii).Value = myReader3.Item(6)
@@ -231,7 +232,12 @@ Partial Public Class Stampabusta
                 'Valuta i dati
                 recuperaDati(myReader3.Item(4), myReader3.Item(6), myReader3.Item(7), myReader3.Item(8), ii)
             Next
-            myReader3.Close()
+            Finally
+                myReader3.Close()
+                If objConnection.State = ConnectionState.Open Then
+                    objConnection.Close()
+                End If
+            End Try
 
         End If
 
@@ -256,9 +262,12 @@ Partial Public Class Stampabusta
             sqlStringa = "SELECT Cognome,Nome FROM Anagrafica WHERE ID=" & IDCliente
             cmd1 = New OleDbCommand(sqlStringa, objConnection)
             myReader1 = cmd1.ExecuteReader
-            myReader1.Read()
-            DataGridView1(5, ii).Value = myReader1.Item(0) & " " & myReader1.Item(1)
-            myReader1.Close()
+            Try
+                myReader1.Read()
+                DataGridView1(5, ii).Value = myReader1.Item(0) & " " & myReader1.Item(1)
+            Finally
+                myReader1.Close()
+            End Try
         Catch ex As Exception
             DataGridView1(5, ii).Value = "Sconosciuto"
         End Try
@@ -272,10 +281,13 @@ Partial Public Class Stampabusta
             sqlStringa = "SELECT Modello FROM Montature WHERE ID=" & IDMontatura
             cmd1 = New OleDbCommand(sqlStringa, objConnection)
             myReader1 = cmd1.ExecuteReader
-            myReader1.Read()
+            Try
+                myReader1.Read()
 
-            DataGridView1(8, ii).Value = myReader1.Item(0)
-            myReader1.Close()
+                DataGridView1(8, ii).Value = myReader1.Item(0)
+            Finally
+                myReader1.Close()
+            End Try
         Catch ex As Exception
             DataGridView1(8, ii).Value = "Sconosciuta"
         End Try
@@ -290,9 +302,12 @@ Partial Public Class Stampabusta
             sqlStringa = "SELECT TipoLente FROM Dettagliolentedx WHERE Lente=" & IDLenteDX
             cmd1 = New OleDbCommand(sqlStringa, objConnection)
             myReader1 = cmd1.ExecuteReader
-            myReader1.Read()
-            DataGridView1(10, ii).Value = myReader1.Item(0)
-            myReader1.Close()
+            Try
+                myReader1.Read()
+                DataGridView1(10, ii).Value = myReader1.Item(0)
+            Finally
+                myReader1.Close()
+            End Try
         Catch ex As Exception
             DataGridView1(10, ii).Value = "Sconosciuta"
         End Try
@@ -306,9 +321,12 @@ Partial Public Class Stampabusta
             sqlStringa = "SELECT TipoLente FROM Dettagliolentesx WHERE Lente=" & IDLenteSX
             cmd1 = New OleDbCommand(sqlStringa, objConnection)
             myReader1 = cmd1.ExecuteReader
-            myReader1.Read()
-            DataGridView1(12, ii).Value = myReader1.Item(0)
-            myReader1.Close()
+            Try
+                myReader1.Read()
+                DataGridView1(12, ii).Value = myReader1.Item(0)
+            Finally
+                myReader1.Close()
+            End Try
         Catch ex As Exception
             DataGridView1(12, ii).Value = "Sconosciuta"
         End Try
