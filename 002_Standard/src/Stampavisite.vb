@@ -51,6 +51,7 @@ Public Class Stampavisite
 
         ' A new preview dialog is built on every call, replacing the one created in
         ' InitializeComponent.
+        If PrintPreviewDialog1 IsNot Nothing Then PrintPreviewDialog1.Dispose()
         PrintPreviewDialog1 = New PrintPreviewDialog
         PrintPreviewDialog1.Document = PrintDocument1
 
@@ -82,6 +83,7 @@ Public Class Stampavisite
     Private Sub stampavisita()
 
 
+        If PrintPreviewDialog1 IsNot Nothing Then PrintPreviewDialog1.Dispose()
         PrintPreviewDialog1 = New PrintPreviewDialog
         PrintPreviewDialog1.Document = PrintDocument2
 
@@ -138,7 +140,9 @@ Public Class Stampavisite
                 ' to its right. Without it the same text moves left to x = 150.
                 If System.IO.File.Exists(PathImmagine) = True Then
 
-                    e.Graphics.DrawImage(Image.FromFile(PathImmagine), 150, 80, 200, 100)
+                    Dim Logo As Image = Image.FromFile(PathImmagine)
+                    e.Graphics.DrawImage(Logo, 150, 80, 200, 100)
+                    Logo.Dispose()
 
                     NomeCamp = myReader3(1).ToString
                     e.Graphics.DrawString(NomeCamp, fontBoldItalic11_bold, Brushes.Black, 360, 80)
@@ -327,11 +331,13 @@ Public Class Stampavisite
         ' This close is skipped if an earlier statement left the connection in a state other than
         ' Open.
         If objConnection.State = ConnectionState.Open Then objConnection.Close()
+        fontBoldItalic11.Dispose() : fontBoldItalic11_bold.Dispose() : fontBoldItalic12.Dispose() : fontBoldItalic22.Dispose() : fontBoldItalic7.Dispose()
 
 
     End Sub
 
     Private Sub stampavisitabianca2()
+        If PrintPreviewDialog1 IsNot Nothing Then PrintPreviewDialog1.Dispose()
         PrintPreviewDialog1 = New PrintPreviewDialog
         PrintPreviewDialog1.Document = PrintDocument3
 
@@ -358,6 +364,7 @@ Public Class Stampavisite
 
 
     Private Sub stampavisita2()
+        If PrintPreviewDialog1 IsNot Nothing Then PrintPreviewDialog1.Dispose()
         PrintPreviewDialog1 = New PrintPreviewDialog
         PrintPreviewDialog1.Document = PrintDocument4
 
@@ -401,7 +408,9 @@ Public Class Stampavisite
 
             If System.IO.File.Exists(PathImmagine) = True Then
 
-                e.Graphics.DrawImage(Image.FromFile(PathImmagine), 150, 80, 200, 100)
+                Dim Logo As Image = Image.FromFile(PathImmagine)
+                e.Graphics.DrawImage(Logo, 150, 80, 200, 100)
+                Logo.Dispose()
 
                 NomeCamp = myReader3(1).ToString
                 e.Graphics.DrawString(NomeCamp, fontBoldItalic11_bold, Brushes.Black, 360, 80)
@@ -573,6 +582,7 @@ Public Class Stampavisite
         End If
 
         If objConnection.State = ConnectionState.Open Then objConnection.Close()
+        fontBoldItalic11.Dispose() : fontBoldItalic11_bold.Dispose() : fontBoldItalic12.Dispose() : fontBoldItalic22.Dispose() : fontBoldItalic7.Dispose()
 
 
     End Sub
