@@ -153,8 +153,11 @@ Public Class StatisticheMerce
             Dim comFor As OleDbCommand = New OleDbCommand(selNum, objConnection)
             comFor.Parameters.AddWithValue("?", oleRead3(0))
             Dim oleReadFor As OleDbDataReader = comFor.ExecuteReader()
-            oleReadFor.Read()
-            FornitoreID = oleReadFor(0)
+            If oleReadFor.Read() Then
+                FornitoreID = oleReadFor(0)
+            Else
+                FornitoreID = -1
+            End If
             oleReadFor.Close()
 
             'SELEZIONO I PREZZI DI VENDITA E DI ACQUISTO
@@ -178,10 +181,12 @@ Public Class StatisticheMerce
 
             oleRead4.Close()
             Dim i As Integer
+            IndiceForn = -1
             ' The supplier is matched on the hidden ID column, and the last matching row wins.
             For i = 0 To (DataGridView1.Rows.Count - 1)
                 If DataGridView1.Rows(i).Cells(0).Value = FornitoreID Then IndiceForn = i
             Next
+            If IndiceForn = -1 Then Continue For
 
             'SE LA TIPOLOGIA E' CARICO , CAMBIA ECC... ECC.......
             If ArtMerce = "CARICO" And CheckBox1.Checked = True And FornitoreID <> "-1" Then
