@@ -138,6 +138,10 @@ Public Class StoricoListaVendite
                 System.IO.File.AppendAllText(System.Windows.Forms.Application.StartupPath & "\Error.log", DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
                 Exit Sub
             End If
+        Finally
+            If objConnection.State = ConnectionState.Open Then
+                objConnection.Close()
+            End If
         End Try
 
     End Sub
@@ -351,6 +355,8 @@ Public Class StoricoListaVendite
 
                     rec3.Close()
 
+                Else
+                    TextBox2.Text = ""
                 End If
             Else
                 TextBox2.Text = ""
