@@ -153,11 +153,16 @@ Public Class StoricoListaVendite
             NumPagParziale = NumPagParziale + 1
         End If
 
-        If objConnection.State = ConnectionState.Closed Then objConnection.Open()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
+        myFont.Dispose()
+        myFontBold.Dispose()
+        myFontP.Dispose()
+        myFontT.Dispose()
 
         Exit Sub
 
 ErrorHandlerLoss:
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
         If Err.Number <> 0 Then
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             File.AppendAllText(Application.StartupPath & "\Error.log", DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
@@ -393,6 +398,8 @@ ErrorHandlerLoss:
                         TextBox2.Text = MyDataReader(2) & " " & MyDataReader(1)
                     End If
                     MyDataReader.Close()
+                Else
+                    TextBox2.Text = ""
                 End If
 
             Else
