@@ -94,45 +94,52 @@ Partial Public Class TessereFidelity
         strSQL = "SELECT * FROM TessereFidelity WHERE CODICE=?"
         objCommand = New OleDbCommand(strSQL, objConnection)
         objCommand.Parameters.AddWithValue("@CODICE", TextBox1.Text)
-        objReader = objCommand.ExecuteReader
-        objReader.Read()
-        Dim cliente As Integer, DataEmissione As Date
-        ' Fields are read by column position: 2 is the customer ID, 3 the issue date, and 4 to 13
-        ' fill the text boxes. Reordering the table's columns silently shifts every value.
-        cliente = objReader.Item(2)
-        DataEmissione = objReader.Item(3)
-        TextBox2.Text = objReader.Item(4)
-        TextBox3.Text = objReader.Item(5)
-        TextBox4.Text = objReader.Item(6)
-        TextBox5.Text = objReader.Item(7)
-        TextBox6.Text = objReader.Item(8)
-        TextBox7.Text = objReader.Item(9)
-        TextBox8.Text = objReader.Item(10)
-        TextBox10.Text = objReader.Item(11)
-        TextBox11.Text = objReader.Item(12)
-        TextBox12.Text = objReader.Item(13)
-        ' Runs only after all ten text boxes hold this card's values, and while the reader is
-        ' still open.
-        totali()
-        objReader.Close()
+        Dim objReader2 As OleDbDataReader = Nothing
+        Try
+            objReader = objCommand.ExecuteReader
+            objReader.Read()
+            Dim cliente As Integer, DataEmissione As Date
+            ' Fields are read by column position: 2 is the customer ID, 3 the issue date, and 4 to 13
+            ' fill the text boxes. Reordering the table's columns silently shifts every value.
+            cliente = objReader.Item(2)
+            DataEmissione = objReader.Item(3)
+            ' A null point count shows as 0, the column's default.
+            TextBox2.Text = Val(objReader.Item(4).ToString)
+            TextBox3.Text = Val(objReader.Item(5).ToString)
+            TextBox4.Text = Val(objReader.Item(6).ToString)
+            TextBox5.Text = Val(objReader.Item(7).ToString)
+            TextBox6.Text = Val(objReader.Item(8).ToString)
+            TextBox7.Text = Val(objReader.Item(9).ToString)
+            TextBox8.Text = Val(objReader.Item(10).ToString)
+            TextBox10.Text = Val(objReader.Item(11).ToString)
+            TextBox11.Text = Val(objReader.Item(12).ToString)
+            TextBox12.Text = Val(objReader.Item(13).ToString)
+            ' Runs only after all ten text boxes hold this card's values, and while the reader is
+            ' still open.
+            totali()
+            objReader.Close()
 
-        If objConnection.State = 0 Then objConnection.Open()
-        ' The ID comes from an Integer, so only a number is ever put into this query text.
-        strSQL = "SELECT Cognome,Nome FROM Anagrafica WHERE ID=" & cliente & ""
-        Dim objCommand2 As OleDbCommand, objReader2 As OleDbDataReader
-        objCommand2 = New OleDbCommand(strSQL, objConnection)
-        objReader2 = objCommand2.ExecuteReader
-        objReader2.Read()
+            If objConnection.State = 0 Then objConnection.Open()
+            ' The ID comes from an Integer, so only a number is ever put into this query text.
+            strSQL = "SELECT Cognome,Nome FROM Anagrafica WHERE ID=" & cliente & ""
+            Dim objCommand2 As OleDbCommand
+            objCommand2 = New OleDbCommand(strSQL, objConnection)
+            objReader2 = objCommand2.ExecuteReader
+            objReader2.Read()
 
-        ' ToString turns a null surname or name into an empty string instead of failing.
-        GroupBox1.Text = "Tessera di " & objReader2.Item(0).ToString & " " & objReader2.Item(1).ToString
-        Label23.Text = objReader2.Item(0).ToString & " " & objReader2.Item(1).ToString
+            ' ToString turns a null surname or name into an empty string instead of failing.
+            GroupBox1.Text = "Tessera di " & objReader2.Item(0).ToString & " " & objReader2.Item(1).ToString
+            Label23.Text = objReader2.Item(0).ToString & " " & objReader2.Item(1).ToString
 
-        objReader2.Close()
-        ' The group box becomes visible only after both the card and the customer reads have
-        ' succeeded.
-        GroupBox1.Visible = True
-        If objConnection.State = 1 Then objConnection.Close()
+            objReader2.Close()
+            ' The group box becomes visible only after both the card and the customer reads have
+            ' succeeded.
+            GroupBox1.Visible = True
+        Finally
+            If objReader IsNot Nothing AndAlso Not objReader.IsClosed Then objReader.Close()
+            If objReader2 IsNot Nothing AndAlso Not objReader2.IsClosed Then objReader2.Close()
+            If objConnection.State = 1 Then objConnection.Close()
+        End Try
     End Sub
 
 
