@@ -174,6 +174,12 @@ Partial Public Class Vendita
 
 esci:
         If Err.Number <> 0 Then
+            For Each lettore As System.Data.OleDb.OleDbDataReader In New System.Data.OleDb.OleDbDataReader() {objDataReader, rsmovimenti1, rsmovimenti1a, rsmovimenti2, rsmovimenti2a, rsmovimenti3, rsmovimenti3a, rsmovimenti4, rsmovimenti4a}
+                If lettore IsNot Nothing AndAlso Not lettore.IsClosed Then lettore.Close()
+            Next
+            If objConnection.State = ConnectionState.Open Then
+                objConnection.Close()
+            End If
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim myFile As String = Application.StartupPath & "\Error.log"
             ' The log date is written day/month/year, unlike the query date.
