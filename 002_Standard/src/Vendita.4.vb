@@ -1,5 +1,6 @@
 Imports System.Data.OleDb
 Imports System.IO
+Imports System.Globalization
 Imports System.Drawing.Printing
 Imports MySql.Data.MySqlClient
 Partial Public Class Vendita
@@ -19,6 +20,7 @@ Partial Public Class Vendita
         On Error GoTo 62000
         Dim cmd, cmd2, cmd7 As OleDbCommand
         Dim sqlQuery, testoq As String
+        Dim codBarOrig, qtOrig As String
         Dim dr As OleDbDataReader
         Dim da As OleDbDataAdapter
         Dim DataGridView1rigacorrente As Integer
@@ -75,8 +77,10 @@ Partial Public Class Vendita
 
         testoq = Principale.TextBox6.Text
 
-        ' Quotes are doubled here and restored further down. If an insert in between fails, the
-        ' handler skips the restore and the boxes keep the doubled quotes.
+        ' Quotes are doubled here and restored further down from the saved values, also when an
+        ' insert in between fails.
+        codBarOrig = TextBox1.Text
+        qtOrig = TextBox13.Text
         TextBox1.Text = TextBox1.Text.Replace("'", "''")
         TextBox13.Text = TextBox13.Text.Replace("'", "''")
 
@@ -88,8 +92,8 @@ Partial Public Class Vendita
         cmd7.Parameters.AddWithValue("@Utente", testoq)
         da = cmd7.ExecuteScalar()
 
-        TextBox1.Text = TextBox1.Text.Replace("''", "'")
-        TextBox13.Text = TextBox13.Text.Replace("''", "'")
+        TextBox1.Text = codBarOrig
+        TextBox13.Text = qtOrig
 
 
         If objConnection.State = ConnectionState.Open Then
@@ -104,76 +108,88 @@ Partial Public Class Vendita
             File.AppendAllText(Application.StartupPath + "\Error.log", DateTime.Now.Day.ToString + "/" + DateTime.Now.Month.ToString + "/" + DateTime.Now.Year.ToString + " Ora:" & Now.Hour & ":" & Now.Minute & " - Error Number: " + CType(Err.Number, String) + " Line:" + CType(Erl(), String) + " in Form " + Me.Name.ToString + " - Descrizione Tecnica: " + Err.Description + vbCrLf)
             '#############################################################
         End If
+        If codBarOrig IsNot Nothing Then
+            TextBox1.Text = codBarOrig
+            TextBox13.Text = qtOrig
+        End If
+        If dr IsNot Nothing AndAlso Not dr.IsClosed Then dr.Close()
+        If objConnection.State = ConnectionState.Open Then
+            objConnection.Close()
+        End If
     End Sub
 
 
     Private Sub sincronizza()
-        ' This routine has no error handler. A failure propagates to the caller and leaves
-        ' objConnection3 open.
+        ' This routine has no error handler. A failure propagates to the caller after
+        ' objConnection3 is closed.
         If objConnection3.State = ConnectionState.Closed Then
             objConnection3.Open()
         End If
         Dim QUANTITAPRECDB As Double
         Dim sqlQuery As Object
         Dim cmd, cmd2 As MySql.Data.MySqlClient.MySqlCommand
-        Dim dr As MySqlDataReader
+        Dim dr As MySqlDataReader = Nothing
         Dim daA As MySqlDataAdapter
+        Try
 
-        ' The count decides between UPDATE and INSERT. Both match on barcode and store name
-        ' together.
-        sqlQuery = "SELECT count(*) FROM `TAB" & IDRete & "` WHERE `CodBar`=@CodBar AND `NomeLocale`=@NomeLocale"
-        cmd = New MySqlCommand(sqlQuery, objConnection3)
-        cmd.Parameters.AddWithValue("@CodBar", TextBox1.Text)
-        cmd.Parameters.AddWithValue("@NomeLocale", NomeLocale)
-        dr = cmd.ExecuteReader()
-        dr.Read()
-
-        Dim i As Integer
-
-        i = dr.Item(0)
-        dr.Close()
-
-        If i > 0 Then
-            'qui codice se trovato
-            'load qt PRECEDENTE
-            sqlQuery = "SELECT Qt FROM `TAB" & IDRete & "` WHERE `CodBar`=@CodBar AND `NomeLocale`=@NomeLocale"
+            ' The count decides between UPDATE and INSERT. Both match on barcode and store name
+            ' together.
+            sqlQuery = "SELECT count(*) FROM `TAB" & IDRete & "` WHERE `CodBar`=@CodBar AND `NomeLocale`=@NomeLocale"
             cmd = New MySqlCommand(sqlQuery, objConnection3)
             cmd.Parameters.AddWithValue("@CodBar", TextBox1.Text)
             cmd.Parameters.AddWithValue("@NomeLocale", NomeLocale)
             dr = cmd.ExecuteReader()
             dr.Read()
 
+            Dim i As Integer
 
-            QUANTITAPRECDB = dr.Item(0)
+            i = dr.Item(0)
             dr.Close()
-            Dim NEWQT As Double
-            ' Subtracts the sold quantity from the stored one. The comma becomes a dot and "* 1"
-            ' turns the text into a number. For example, a stored 10 and a typed "2" give 8.
-            NEWQT = QUANTITAPRECDB - TextBox13.Text.Replace(",", ".") * 1 'PRENDE VALORE com . da virgola chiudo con * 1 ' funziona
-            '' update nuovo
-            'aggiornamento memorizzazione record
-            sqlQuery = "UPDATE `TAB" & IDRete & "` SET `Qt`='" & NEWQT & " ', Data='" & Date.Today.Year.ToString + "-" + Date.Today.Month.ToString + "-" + Date.Today.Day.ToString & "' WHERE `CodBar`=@CodBar AND `NomeLocale`= @NomeLocale"
-            cmd2 = New MySqlCommand(sqlQuery, objConnection3)
-            cmd2.Parameters.AddWithValue("@CodBar", TextBox1.Text)
-            cmd2.Parameters.AddWithValue("@NomeLocale", NomeLocale)
 
-            daA = cmd2.ExecuteScalar()
+            If i > 0 Then
+                'qui codice se trovato
+                'load qt PRECEDENTE
+                sqlQuery = "SELECT Qt FROM `TAB" & IDRete & "` WHERE `CodBar`=@CodBar AND `NomeLocale`=@NomeLocale"
+                cmd = New MySqlCommand(sqlQuery, objConnection3)
+                cmd.Parameters.AddWithValue("@CodBar", TextBox1.Text)
+                cmd.Parameters.AddWithValue("@NomeLocale", NomeLocale)
+                dr = cmd.ExecuteReader()
+                dr.Read()
 
-        Else
-            '''''qui dati inseriti
 
-            sqlQuery = "INSERT INTO `TAB" & IDRete & "` (`ID`, `Qt`, `CodBar`, `Desc`, `NomeLocale`, `Data`) VALUES " & "(NULL,'" & TextBox13.Text.Replace(",", ".") * 1 & "',@CodBar,@Desc,@NomeLocale,'" & Date.Today.Year.ToString + "-" + Date.Today.Month.ToString + "-" & Date.Today.Day.ToString & "');"
-            cmd2 = New MySqlCommand(sqlQuery, objConnection3)
-            cmd2.Parameters.AddWithValue("@CodBar", TextBox1.Text)
-            cmd2.Parameters.AddWithValue("@Desc", TextBox3.Text)
-            cmd2.Parameters.AddWithValue("@NomeLocale", NomeLocale)
+                QUANTITAPRECDB = dr.Item(0)
+                dr.Close()
+                Dim NEWQT As Double
+                ' Subtracts the sold quantity from the stored one. The comma becomes a dot and the text
+                ' is read as an invariant-culture number. For example, a stored 10 and a typed "2" give 8.
+                NEWQT = QUANTITAPRECDB - Double.Parse(TextBox13.Text.Replace(",", "."), CultureInfo.InvariantCulture) * 1 'PRENDE VALORE com . da virgola chiudo con * 1 ' funziona
+                '' update nuovo
+                'aggiornamento memorizzazione record
+                sqlQuery = "UPDATE `TAB" & IDRete & "` SET `Qt`='" & NEWQT.ToString(CultureInfo.InvariantCulture) & " ', Data='" & Date.Today.Year.ToString + "-" + Date.Today.Month.ToString + "-" + Date.Today.Day.ToString & "' WHERE `CodBar`=@CodBar AND `NomeLocale`= @NomeLocale"
+                cmd2 = New MySqlCommand(sqlQuery, objConnection3)
+                cmd2.Parameters.AddWithValue("@CodBar", TextBox1.Text)
+                cmd2.Parameters.AddWithValue("@NomeLocale", NomeLocale)
 
-            daA = cmd2.ExecuteScalar()
-        End If
+                daA = cmd2.ExecuteScalar()
 
-        If objConnection3.State = ConnectionState.Open Then
-            objConnection3.Close()
-        End If
+            Else
+                '''''qui dati inseriti
+
+                sqlQuery = "INSERT INTO `TAB" & IDRete & "` (`ID`, `Qt`, `CodBar`, `Desc`, `NomeLocale`, `Data`) VALUES " & "(NULL,'" & Double.Parse(TextBox13.Text.Replace(",", "."), CultureInfo.InvariantCulture).ToString(CultureInfo.InvariantCulture) & "',@CodBar,@Desc,@NomeLocale,'" & Date.Today.Year.ToString + "-" + Date.Today.Month.ToString + "-" & Date.Today.Day.ToString & "');"
+                cmd2 = New MySqlCommand(sqlQuery, objConnection3)
+                cmd2.Parameters.AddWithValue("@CodBar", TextBox1.Text)
+                cmd2.Parameters.AddWithValue("@Desc", TextBox3.Text)
+                cmd2.Parameters.AddWithValue("@NomeLocale", NomeLocale)
+
+                daA = cmd2.ExecuteScalar()
+            End If
+
+        Finally
+            If dr IsNot Nothing AndAlso Not dr.IsClosed Then dr.Close()
+            If objConnection3.State = ConnectionState.Open Then
+                objConnection3.Close()
+            End If
+        End Try
 
     End Sub
     Private Sub ComboBox2_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox2.SelectedIndexChanged
@@ -303,10 +319,14 @@ Partial Public Class Vendita
         End If
 
 
-        If objConnection.State = ConnectionState.Closed Then
-            objConnection.Open()
+        If objConnection.State = ConnectionState.Open Then
+            objConnection.Close()
         End If
 
+        fontRK.Dispose()
+        fontZG.Dispose()
+        fontRT.Dispose()
+        fontRKx.Dispose()
         Exit Sub
 65000:
         If Err.Number <> 0 Then
@@ -314,6 +334,13 @@ Partial Public Class Vendita
             '#####SCRIVE LOG ERRORI############################
             File.AppendAllText(Application.StartupPath + "\Error.log", DateTime.Now.Day.ToString + "/" + DateTime.Now.Month.ToString + "/" + DateTime.Now.Year.ToString + " Ora:" & Now.Hour & ":" & Now.Minute & " - Error Number: " + CType(Err.Number, String) + " Line:" + CType(Erl(), String) + " in Form " + Me.Name.ToString + " - Descrizione Tecnica: " + Err.Description + vbCrLf)
             '#############################################################
+        End If
+        If fontRK IsNot Nothing Then fontRK.Dispose()
+        If fontZG IsNot Nothing Then fontZG.Dispose()
+        If fontRT IsNot Nothing Then fontRT.Dispose()
+        If fontRKx IsNot Nothing Then fontRKx.Dispose()
+        If objConnection.State = ConnectionState.Open Then
+            objConnection.Close()
         End If
     End Sub
 
