@@ -40,7 +40,7 @@ Partial Public Class Vendita
             If DataGridView1.RowCount > 0 Then
                 If MsgBox("Generare una Fattura da questa lista di vendita?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                     Call GeneraFattura()
-                    Me.Close()
+                    If Principale.FatturazioneToolStripMenuItem1.Enabled = True Then Me.Close()
                 End If
             Else
                 MsgBox("La lista vendita è vuota!!!", MsgBoxStyle.Exclamation)
@@ -194,11 +194,10 @@ ERRH:
             cmd1.Parameters.AddWithValue("?", CodInt)
             Dim dr1 As OleDbDataReader
             dr1 = cmd1.ExecuteReader()
-            dr1.Read()
-            ' For an unknown article Read returns False and dr1(0) throws. A null IVAConsigliata
-            ' cannot be converted to String. Both cases fall into the Catch and count as having no
-            ' rate.
-            Dim SConferma As String = dr1(0)
+            ' An unknown article or a null IVAConsigliata leaves SConferma empty, which counts as
+            ' having no rate.
+            Dim SConferma As String = ""
+            If dr1.Read() Then SConferma = dr1(0).ToString
             dr1.Close()
             If objConnection.State = ConnectionState.Open Then objConnection.Close()
             ' Only a non-empty numeric rate counts as valid. Anything else makes GeneraFattura ask
@@ -272,11 +271,11 @@ ERRH:
         Dim QDisp, QReq As Object
         QDisp = TextBox13.Text
         QReq = TextBox14.Text
-        ' An empty field counts as zero. Int drops decimals and throws on text that is not
-        ' numeric. With 5 available and 3 requested the first branch runs; with 5 and 5 the second
+        ' An empty or non-numeric field counts as zero, and Int drops decimals.
+        ' With 5 available and 3 requested the first branch runs; with 5 and 5 the second
         ' one does.
-        If TextBox13.Text = "" Then QDisp = "0"
-        If TextBox14.Text = "" Then QReq = "0"
+        If Not IsNumeric(TextBox13.Text) Then QDisp = "0"
+        If Not IsNumeric(TextBox14.Text) Then QReq = "0"
         If Int(QDisp) > Int(QReq) Then
             ' The label is shown only while a quantity is typed, so an empty request leaves it as
             ' it was.
@@ -389,7 +388,7 @@ ERRH:
             If DataGridView1.RowCount > 0 Then
                 If MsgBox("Generare una Ricevuta Fiscale da questa lista di vendita?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                     Call GeneraRicevutaFiscale()
-                    Me.Close()
+                    If Principale.FatturazioneToolStripMenuItem1.Enabled = True Then Me.Close()
                 End If
             Else
                 MsgBox("La lista vendita è vuota!!!", MsgBoxStyle.Exclamation)
