@@ -159,6 +159,8 @@ Partial Public Class Vendita
 errorHandler:
 
         If Err.Number <> 0 Then
+            If objReader IsNot Nothing AndAlso Not objReader.IsClosed Then objReader.Close()
+            If objConnection IsNot Nothing AndAlso objConnection.State <> ConnectionState.Closed Then objConnection.Close()
             strMsg = "Unexpected error" + Err.Number.ToString & " in Form " + Me.Name.ToString + ControlChars.NewLine + "Contattare il Fornitore del Software per segnalare l'errore."
             MsgBox(strMsg)
 
