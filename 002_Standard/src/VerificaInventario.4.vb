@@ -43,9 +43,9 @@ Partial Public Class VerificaInventario : Inherits System.Windows.Forms.Form
                 DataGridView2.Item(1, counter).Value = Int(DataGridView2.Item(1, counter).Value) + NumericUpDown1.Value
 
 
-                ' Doubling single quotes keeps a code like O'B from ending the SQL literal,
-                ' turning it into O''B.
-                Strsql = "UPDATE VerificaInventarioControllo SET CampoN1=" & DataGridView2.Item(1, counter).Value & " WHERE CampoA1='" & TextBox4.Text.Replace("'", "''") & "'"
+                ' The row is updated by the ID held in cell 0, so other lists with the same code
+                ' keep their own quantity.
+                Strsql = "UPDATE VerificaInventarioControllo SET CampoN1=" & DataGridView2.Item(1, counter).Value & " WHERE ID=" & DataGridView2.Item(0, counter).Value
 
 
                 Dim objCommand7 As OleDb.OleDbCommand = New OleDb.OleDbCommand(Strsql, objConnection)
@@ -131,6 +131,7 @@ Partial Public Class VerificaInventario : Inherits System.Windows.Forms.Form
             objCommand4.Parameters.AddWithValue("@CampoN1", NumericUpDown1.Value.ToString())
             objCommand4.Parameters.AddWithValue("@CampoN2", myData2(26))
             objCommand4.Parameters.AddWithValue("@IDElenco", TextBoxIDControllo.Text)
+            myData2.Close()
             Dim myData4 As OleDb.OleDbDataAdapter
             myData4 = objCommand4.ExecuteScalar
 
