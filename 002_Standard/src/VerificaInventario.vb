@@ -130,32 +130,35 @@ Partial Public Class VerificaInventario
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
         If ComboBox1.Text = "" Then Exit Sub
         If MsgBox("Sicuro di voler Eliminare l'Elenco Base Selezionato?", vbYesNo) = vbYes Then
-            EliminaElenco()
+            EliminaElenco(True)
             ' The combo is refilled so it matches the database after the delete.
             RimepiComboElenchiInventari()
         End If
     End Sub
-    Private Sub EliminaElenco()
+    Private Sub EliminaElenco(Optional ByVal Base As Boolean = False)
         If objConnection.State = ConnectionState.Closed Then objConnection.Open()
         Dim objSQL As String
         Dim objCom, objCom1 As OleDbCommand
         Dim objLeggi, objLeggi1 As OleDbDataAdapter
         ' Item rows are deleted before the list row, so no item is left referring to a removed
-        ' list. Both statements use the ID in TextBoxIDControllo.
-        objSQL = "DELETE FROM VerificaInventarioControllo WHERE IDElenco=?"
+        ' list. Both statements use the ID in TextBoxIDControllo, or in TextBoxIDElenco for the
+        ' base list (Base).
+        Dim IDElenco As String = If(Base, TextBoxIDElenco.Text, TextBoxIDControllo.Text)
+        objSQL = If(Base, "DELETE FROM VerificaInventarioBase WHERE IDElenco=?", "DELETE FROM VerificaInventarioControllo WHERE IDElenco=?")
         objCom = New OleDbCommand(objSQL, objConnection)
         ' OLE DB parameters are positional: the "?" name is ignored, and only the order in which
         ' parameters are added matters.
-        objCom.Parameters.AddWithValue("?", TextBoxIDControllo.Text)
+        objCom.Parameters.AddWithValue("?", IDElenco)
         objLeggi = objCom.ExecuteScalar()
-        objSQL = "DELETE FROM VerificaControlloElenchi WHERE ID=?"
+        objSQL = If(Base, "DELETE FROM VerificaInventarioElenchi WHERE ID=?", "DELETE FROM VerificaControlloElenchi WHERE ID=?")
         objCom1 = New OleDbCommand(objSQL, objConnection)
-        objCom1.Parameters.AddWithValue("?", TextBoxIDControllo.Text)
+        objCom1.Parameters.AddWithValue("?", IDElenco)
         objLeggi1 = objCom1.ExecuteScalar()
         If objConnection.State = ConnectionState.Open Then objConnection.Close()
-        MsgBox("Elenco di Controllo Eliminato!", vbInformation)
+        MsgBox(If(Base, "Elenco Base Eliminato!", "Elenco di Controllo Eliminato!"), vbInformation)
     End Sub
     Private Sub ComboBox1_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboBox1.SelectedIndexChanged
+        If ComboBox1.SelectedIndex < 0 Then Exit Sub
         CaricaElencoBase(ComboBox1.SelectedIndex)
         ' The control list is reloaded only when DataGridView2 already has rows. The comparison
         ' runs either way.
