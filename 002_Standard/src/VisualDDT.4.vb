@@ -268,7 +268,7 @@ errHandler:
     Private Sub ComboBox2_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox2.SelectedIndexChanged
         On Error Resume Next
         Dim prezzo As Double = TextBox14.Text
-        Dim totale As Double = TextBox12.Text
+        Dim totale As Double = TextBox12.Text * 1 * TextBox10.Text
         If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And Not (prezzo > totale) Then
             Button5.Enabled = True
         Else
@@ -279,7 +279,7 @@ errHandler:
     Private Sub ComboBox3_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox3.SelectedIndexChanged
         On Error Resume Next
         Dim prezzo As Double = TextBox14.Text
-        Dim totale As Double = TextBox12.Text
+        Dim totale As Double = TextBox12.Text * 1 * TextBox10.Text
         If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And Not (prezzo > totale) Then
             Button5.Enabled = True
         Else
