@@ -29,9 +29,9 @@ Partial Public Class VisualDDT
 
         ' Any failure in the read falls back to the FIVA1..FIVA4 defaults. This includes the case
         ' where no IvaFatture row exists for IDF, because Item then throws.
+        Dim thisReader As OleDbDataReader = Nothing
         Try
             Dim objCmd As OleDbCommand
-            Dim thisReader As OleDbDataReader
 
             Dim Com1 = "SELECT iva1,iva2,iva3,iva4 FROM IvaFatture WHERE IDfattura=" & IDF & ""
             objCmd = New OleDbCommand(Com1, objConnection)
@@ -45,6 +45,7 @@ Partial Public Class VisualDDT
             Call riempiiva(thisReader.Item(0), thisReader.Item(1), thisReader.Item(2), thisReader.Item(3))
             thisReader.Close()
         Catch ex As Exception
+            If thisReader IsNot Nothing AndAlso Not thisReader.IsClosed Then thisReader.Close()
             DataGridView2.Rows(0).Cells(1).Value = FIVA1 & "%"
             DataGridView2.Rows(1).Cells(1).Value = FIVA2 & "%"
             DataGridView2.Rows(2).Cells(1).Value = FIVA3 & "%"
@@ -272,8 +273,8 @@ Partial Public Class VisualDDT
             thisReaderConv4.Close()
         End If
 
-        ' Closed only on the normal path. Each method here reopens the connection when it finds it
-        ' Closed.
+        ' Closed here on the normal path and in ErrHandler on error. Each method here reopens the
+        ' connection when it finds it Closed.
         If (objConnection.State = ConnectionState.Open) Then : objConnection.Close()
         End If
 
@@ -284,6 +285,8 @@ ErrHandler:
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & ControlChars.NewLine & "Contattare il Fornitore del Software per segnalare l'errore.")
             ' The time parts of the log line are not zero-padded, so 09:05 is written as 9:5.
             File.AppendAllText(Application.StartupPath & "\Error.log", DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & ControlChars.NewLine)
+            If thisReaderGiorno IsNot Nothing AndAlso Not thisReaderGiorno.IsClosed Then thisReaderGiorno.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
         Else
         End If
     End Sub
