@@ -44,12 +44,15 @@ Partial Public Class VisualFattura
         Dim SQL As String = "Select * FROM DatiFatture"
         C = New OleDbCommand(SQL, objConnection)
         R = C.ExecuteReader()
-        R.Read()
-        ' Only the tax code is upper-cased.
-        MioCodFis = R.Item(8).ToString.ToUpper
-        ' The reader is closed before returning so the next lookup can run on the same connection,
-        ' which is left open.
-        R.Close()
+        Try
+            R.Read()
+            ' Only the tax code is upper-cased.
+            MioCodFis = R.Item(8).ToString.ToUpper
+        Finally
+            ' The reader is closed before returning so the next lookup can run on the same connection,
+            ' which is left open.
+            R.Close()
+        End Try
         MioCF = MioCodFis
     End Function
 
