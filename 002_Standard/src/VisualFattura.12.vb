@@ -8,7 +8,7 @@ Partial Public Class VisualFattura
     Public Function ControlloDecimali(Cifra As Object) As String
         Dim RitornoValore As String = Cifra.ToString().Replace(".", ",")
 
-        If Cifra.ToString().Contains(",") Then
+        If RitornoValore.Contains(",") Then
             ' A single decimal digit is padded, so "3,5" becomes "3,50"; longer decimals pass
             ' unchanged.
             If RitornoValore(RitornoValore.Length - 2) = "," Then RitornoValore = RitornoValore & "0"
