@@ -63,6 +63,9 @@ Err_:
             System.IO.File.AppendAllText(sFilePath, DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
         Else
         End If
+        If objDtr1 IsNot Nothing AndAlso Not objDtr1.IsClosed Then objDtr1.Close()
+        If objDtr IsNot Nothing AndAlso Not objDtr.IsClosed Then objDtr.Close()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
 
     End Sub
 
@@ -242,6 +245,9 @@ Err_:
             System.IO.File.AppendAllText(sFilePath, DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
         Else
         End If
+        ' Closing the connection also closes any reader still open on it.
+        If objDtr IsNot Nothing AndAlso Not objDtr.IsClosed Then objDtr.Close()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
     End Sub
 
     Private Sub DataGridView4_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles DataGridView4.MouseClick
