@@ -72,6 +72,11 @@ Partial Public Class VisualFattura
 
     Private Sub GeneraFatturaElettronicaPrivato()
 
+        Dim ValoreTest As Integer
+        If Not Integer.TryParse(ComboBox7.Text, ValoreTest) OrElse Not Integer.TryParse(ComboBox1.Text, ValoreTest) Then
+            MsgBox("Selezionare il numero e l'anno della fattura.", MsgBoxStyle.Information)
+            Exit Sub
+        End If
         VisualizzazioneXML()
         SAVEDOCUMENTO()
 
@@ -115,7 +120,7 @@ Partial Public Class VisualFattura
 
         cm = New OleDbCommand(Selezione, objConnection)
         ' ComboBox7 and ComboBox1 must hold integer text. After a year change they are "" and
-        ' "Selezionare", so CInt throws until both are chosen.
+        ' "Selezionare", so GeneraFatturaElettronicaPrivato stops before the XML until both are chosen.
         cm.Parameters.AddWithValue("?", CInt(ComboBox7.Text))
         cm.Parameters.AddWithValue("?", CInt(ComboBox1.Text))
         dr = cm.ExecuteReader()
