@@ -15,6 +15,7 @@ Partial Public Class VisualFattura
         Dim Num10 As Integer = 0
         Dim Num12 As Integer = 0
 
+        Try
         If objConnection.State = ConnectionState.Closed Then
             objConnection.Open()
         End If
@@ -85,15 +86,19 @@ Partial Public Class VisualFattura
         sqlDOC = "INSERT INTO FattureElettroniche" & Modalita & " (FattID,Numero,Anno,Mese,Giorno,Numerazione,Generata,Firmata,Spedita,Archiviata,DOC,ModChiaro,ModXML,NomeFile,FileFirmato) VALUES "
         sqlDOC = sqlDOC & "(" & mioiddocumento & "," & ProgProxDoc & ",?,?,?,"
         sqlDOC = sqlDOC & "?,'NO','NO','NO','NO'," & ultimoID & ",'',?,?,'')"
-        cmd = New OleDbCommand(sqlDOC, objConnection)
+        ' The company's data are read before the transaction opens, as their lookups run outside it.
+        Dim cfCP As String = MioCF(), pivaCP As String = MioPiva(), denominazioneCP As String = MioDenominazione()
+        Dim viaCP As String = MioVia(), civicoCP As String = MioNciv(), capCP As String = MioCAP(), comuneCP As String = MioComune(), provinciaCP As String = MioProvincia()
+        Dim tr As OleDbTransaction = objConnection.BeginTransaction()
+        cmd = New OleDbCommand(sqlDOC, objConnection, tr)
         cmd.Parameters.AddWithValue("@Anno", ComboBox1.Text)
         cmd.Parameters.AddWithValue("@Mese", ComboBox9.Text)
         cmd.Parameters.AddWithValue("@Giorno", DataGridView4.Item(2, DataGridView4.CurrentRow.Index).Value)
         cmd.Parameters.AddWithValue("@Numerazione", Numerazione)
         cmd.Parameters.AddWithValue("@ModXML", TextBox172.Text)
-        cmd.Parameters.AddWithValue("@NomeFile", "IT_" & MioCF.ToUpper & "_" & mioidDOC & ".xml")
+        cmd.Parameters.AddWithValue("@NomeFile", "IT_" & cfCP.ToUpper & "_" & mioidDOC & ".xml")
         Dim rdDOC As OleDbDataAdapter = cmd.ExecuteScalar
-        cm1 = New OleDbCommand("SELECT max(ID) FROM FattureElettroniche" & Modalita & "", objConnection)
+        cm1 = New OleDbCommand("SELECT max(ID) FROM FattureElettroniche" & Modalita & "", objConnection, tr)
         rd1 = cm1.ExecuteReader
         rd1.Read()
         Dim newiddoc As Object = rd1.Item(0)
@@ -102,9 +107,9 @@ Partial Public Class VisualFattura
             objConnection.Open()
         End If
         sqlDOC = "INSERT INTO FattureElettroniche" & Modalita & "IntestazioneSalvaDT (IDFattura,IDPaese,IDCodice,ProgressivoInvio,FormatoTrasmissione,CodiceDestinatario,Telefono,Mail,PEC) VALUES "
-        sqlDOC = sqlDOC & "(" & newiddoc & ",'IT','" & MioPiva.Replace("'", "''") & "','" & mioidDOC & "','" & Modalita & "','0000000',"
+        sqlDOC = sqlDOC & "(" & newiddoc & ",'IT','" & pivaCP.Replace("'", "''") & "','" & mioidDOC & "','" & Modalita & "','0000000',"
         sqlDOC = sqlDOC & "'','','')"
-        cmd = New OleDbCommand(sqlDOC, objConnection)
+        cmd = New OleDbCommand(sqlDOC, objConnection, tr)
         Dim rdDT As OleDbDataAdapter = cmd.ExecuteScalar
         If objConnection.State = ConnectionState.Closed Then
             objConnection.Open()
@@ -126,14 +131,14 @@ Partial Public Class VisualFattura
         sqlDOC = sqlDOC & "SO, IndirizzoSO, CivicoSO, CAPSO, "
         sqlDOC = sqlDOC & "ComuneSO,ProvSO,REA,UfficioREA,NumREA,SpA,SApA,Srl,Capitale,SU,"
         sqlDOC = sqlDOC & "SL,TelCP,FaxCP,MailCP,RifAmCP) VALUES "
-        sqlDOC = sqlDOC & "(" & newiddoc & ",'IT','" & MioPiva.Replace("'", "''") & "','" & MioCF.Replace("'", "''") & "','" & mycodicefiscalecp & "','" & MioDenominazione.Replace("'", "''") & "','','','','',"
+        sqlDOC = sqlDOC & "(" & newiddoc & ",'IT','" & pivaCP.Replace("'", "''") & "','" & cfCP.Replace("'", "''") & "','" & mycodicefiscalecp & "','" & denominazioneCP.Replace("'", "''") & "','','','','',"
         sqlDOC = sqlDOC & "'','','','','RF18',"
-        sqlDOC = sqlDOC & "'" & MioVia.Replace("'", "''") & "','" & MioNciv.Replace("'", "''") & "','" & MioCAP.Replace("'", "''") & "','" & MioComune.Replace("'", "''") & "','" & MioProvincia.Replace("'", "''") & "','IT',"
+        sqlDOC = sqlDOC & "'" & viaCP.Replace("'", "''") & "','" & civicoCP.Replace("'", "''") & "','" & capCP.Replace("'", "''") & "','" & comuneCP.Replace("'", "''") & "','" & provinciaCP.Replace("'", "''") & "','IT',"
         sqlDOC = sqlDOC & "'" & myregimecp & "','','','',"
         sqlDOC = sqlDOC & "'','','" & mypgcp & "','','','" & myformprocesso & "','" & mysotfidu & "','" & myfatturarefarendiconto & "','','',"
         sqlDOC = sqlDOC & "'LS','','','','')"
 
-        cmd = New OleDbCommand(sqlDOC, objConnection)
+        cmd = New OleDbCommand(sqlDOC, objConnection, tr)
         Dim rdCP As OleDbDataAdapter = cmd.ExecuteScalar
         If objConnection.State = ConnectionState.Closed Then
             objConnection.Open()
@@ -145,7 +150,7 @@ Partial Public Class VisualFattura
         sqlDOC = sqlDOC & "(" & newiddoc & ",'" & mythereziosoggfattura & "','','','','" & myflagpaganterzi & "',"
         sqlDOC = sqlDOC & "'','','',"
         sqlDOC = sqlDOC & "'','')"
-        cmd = New OleDbCommand(sqlDOC, objConnection)
+        cmd = New OleDbCommand(sqlDOC, objConnection, tr)
         Dim rdRF As OleDbDataAdapter = cmd.ExecuteScalar
         If objConnection.State = ConnectionState.Closed Then
             objConnection.Open()
@@ -168,7 +173,7 @@ Partial Public Class VisualFattura
         sqlDOC = sqlDOC & "'','','',"
         sqlDOC = sqlDOC & "" & countflagautofatt & ",'','',"
         sqlDOC = sqlDOC & "" & countavvisamomagazzino & ",'','','')"
-        cmd = New OleDbCommand(sqlDOC, objConnection)
+        cmd = New OleDbCommand(sqlDOC, objConnection, tr)
         Dim rdCC As OleDbDataAdapter = cmd.ExecuteScalar
         If objConnection.State = ConnectionState.Closed Then
             objConnection.Open()
@@ -180,19 +185,19 @@ Partial Public Class VisualFattura
         sqlDOC = sqlDOC & "(" & newiddoc & ",'" & myflagsocemitfatt & "','','','','" & myflagsocemttrasm & "',"
         sqlDOC = sqlDOC & "'','','',"
         sqlDOC = sqlDOC & "'','','')"
-        cmd = New OleDbCommand(sqlDOC, objConnection)
+        cmd = New OleDbCommand(sqlDOC, objConnection, tr)
         Dim rdTI As OleDbDataAdapter = cmd.ExecuteScalar
         sqlDOC = "INSERT INTO FattureElettroniche" & Modalita & "CorpoSalvaDatiGeneraliDG (IDFattura,IDFatt,"
         sqlDOC = sqlDOC & "TipoDocumento,Divisa,Data,Numero,"
         sqlDOC = sqlDOC & "Numerazione,Ritenuta,ImportoRitenuta,AliquotaRitenuta,"
         sqlDOC = sqlDOC & "CausaleRitenuta,Bollo,ImportoTotDocumento,Arrotondamento,"
         sqlDOC = sqlDOC & " Causale,Art73) VALUES "
-        sqlDOC = sqlDOC & "(" & newiddoc & ",1,"
+        sqlDOC = sqlDOC & "(" & newiddoc & "," & ultimoID & ","
         sqlDOC = sqlDOC & "'TD02','EUR','" & DataFtPr() & "','" & ComboBox7.Text.Replace("'", "''") & "',"
         sqlDOC = sqlDOC & "'" & ComboBox11.Text.Replace("'", "''") & "','NO','','',"
         sqlDOC = sqlDOC & "'','','" & DataGridView3.Item(1, 0).Value.ToString.Replace("'", "''") & "','',"
         sqlDOC = sqlDOC & "'','')"
-        cmd = New OleDbCommand(sqlDOC, objConnection)
+        cmd = New OleDbCommand(sqlDOC, objConnection, tr)
         Dim rdDG As OleDbDataAdapter = cmd.ExecuteScalar
 
         For Num98 = 0 To DataGridView1.RowCount - 1
@@ -216,7 +221,7 @@ Partial Public Class VisualFattura
                 sqlDOC = sqlDOC & "'0','0','" & DataGridView1.Item(5, Num98).Value.ToString.Replace("'", "''") & "',"
                 sqlDOC = sqlDOC & "'" & (DataGridView1.Item(8, Num98).Value - DataGridView1.Item(5, Num98).Value).ToString.Replace("'", "''") & "','I','')"
 
-                Dim cmdDatiBeniServiziDL As New OleDb.OleDbCommand(sqlDOC, objConnection)
+                Dim cmdDatiBeniServiziDL As New OleDb.OleDbCommand(sqlDOC, objConnection, tr)
                 Dim rdDatiBeniServiziDL As OleDbDataAdapter = cmdDatiBeniServiziDL.ExecuteScalar
             End If
         Next
@@ -238,11 +243,14 @@ Partial Public Class VisualFattura
         sqlDOC = sqlDOC & "'','','',"
         sqlDOC = sqlDOC & "'','','')"
 
-        Dim cmdDatiPagamento As New OleDb.OleDbCommand(sqlDOC, objConnection)
+        Dim cmdDatiPagamento As New OleDb.OleDbCommand(sqlDOC, objConnection, tr)
         Dim rdDatiPagamento As OleDbDataAdapter = cmdDatiPagamento.ExecuteScalar
+        tr.Commit()
+        Finally
         If objConnection.State = ConnectionState.Open Then
             objConnection.Close()
         End If
+        End Try
     End Sub
 
 End Class
