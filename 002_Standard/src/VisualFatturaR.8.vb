@@ -70,6 +70,8 @@ Partial Public Class VisualFatturaR
         End If
         Dim objCommand8 As OleDb.OleDbCommand
         Dim objReader8 As OleDb.OleDbDataReader
+        Dim objReader8a As OleDb.OleDbDataReader = Nothing
+        Dim objReaderecliente As OleDb.OleDbDataReader = Nothing
         Dim numerotot As Integer
         Dim filtroanno As String = " WHERE ANNO=? AND Numerazione =''"
         Dim annoFiltrato As Boolean = True
@@ -97,7 +99,7 @@ Partial Public Class VisualFatturaR
             If annoFiltrato Then
                 objCommand8a.Parameters.AddWithValue("@Anno", ComboBox10.SelectedItem)
             End If
-            Dim objReader8a As OleDb.OleDbDataReader = objCommand8a.ExecuteReader()
+            objReader8a = objCommand8a.ExecuteReader()
             For i As Integer = 0 To numerotot - 1
                 objReader8a.Read()
                 ' Cells 0, 1, 3 and 4 are copied back to ComboBox1, ComboBox9, TextBox24 and
@@ -113,15 +115,16 @@ Partial Public Class VisualFatturaR
                 Dim objCommandecliente = New OleDb.OleDbCommand(sqlecliente, objConnection)
                 ' The customer row is matched on field 0 of the invoice.
                 objCommandecliente.Parameters.AddWithValue("@Fattura", objReader8a(0))
-                Dim objReaderecliente As OleDb.OleDbDataReader = objCommandecliente.ExecuteReader
-                objReaderecliente.Read()
-                ' Shows field 1 when field 12 is "R" or when fields 2 and 3 are both empty.
-                ' Otherwise it shows fields 2 and 3 joined by a space. VB "Or" and "And" evaluate
-                ' both sides.
-                If (objReaderecliente(12) = "R") Or (objReaderecliente(2).ToString = "" And objReaderecliente(3).ToString = "") Then
-                    DataGridView4.Rows(i).Cells(5).Value = objReaderecliente(1).ToString
-                Else
-                    DataGridView4.Rows(i).Cells(5).Value = objReaderecliente(2).ToString & " " & objReaderecliente(3).ToString
+                objReaderecliente = objCommandecliente.ExecuteReader
+                If objReaderecliente.Read() Then
+                    ' Shows field 1 when field 12 is "R" or when fields 2 and 3 are both empty.
+                    ' Otherwise it shows fields 2 and 3 joined by a space. VB "Or" and "And"
+                    ' evaluate both sides.
+                    If (objReaderecliente(12).ToString = "R") Or (objReaderecliente(2).ToString = "" And objReaderecliente(3).ToString = "") Then
+                        DataGridView4.Rows(i).Cells(5).Value = objReaderecliente(1).ToString
+                    Else
+                        DataGridView4.Rows(i).Cells(5).Value = objReaderecliente(2).ToString & " " & objReaderecliente(3).ToString
+                    End If
                 End If
                 objReaderecliente.Close()
             Next
@@ -136,6 +139,8 @@ Partial Public Class VisualFatturaR
 ' Any error above jumps here, and the remaining rows are not filled. Hour and minute are not
 ' zero-padded, so 9:07 is logged as "Ora:9:7".
 L0:     If Err.Number <> 0 Then
+            If objReaderecliente IsNot Nothing AndAlso Not objReaderecliente.IsClosed Then objReaderecliente.Close()
+            If objReader8a IsNot Nothing AndAlso Not objReader8a.IsClosed Then objReader8a.Close()
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & _
                   "Contattare il Fornitore del Software per segnalare l'errore.")
             File.AppendAllText(Application.StartupPath & "\Error.log", DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Erl() & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
