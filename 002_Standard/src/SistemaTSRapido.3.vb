@@ -44,6 +44,7 @@ Partial Public Class SistemaTSRapido
             End If
 
             Me.Close()
+            Exit Sub
 
         Else
 
@@ -507,26 +508,29 @@ errFound:
                 ' placeholder.
                 commandselect.Parameters.AddWithValue("?", TextBox1.Text)
                 Dim readerpresente As OleDbDataReader = commandselect.ExecuteReader
-                readerpresente.Read()
+                Try
+                    readerpresente.Read()
 
-                ' Column 0 of Merce is kept as the product code, column 9 as the price, column 19
-                ' marks CE items with "SI", and column 3 is the description.
-                TextBox12.Text = readerpresente(0)
-                NumericUpDown1.Value = 1
-                NumericUpDown2.Value = readerpresente(9).ToString()
+                    ' Column 0 of Merce is kept as the product code, column 9 as the price, column 19
+                    ' marks CE items with "SI", and column 3 is the description.
+                    TextBox12.Text = readerpresente(0)
+                    NumericUpDown1.Value = 1
+                    NumericUpDown2.Value = readerpresente(9).ToString()
 
-                If readerpresente(19).ToString() = "SI" Then
-                    ' Selecting the item raises SelectedIndexChanged, which copies the two-letter
-                    ' code "AD" into TextBox2.
-                    ComboBox2.SelectedItem = "AD - Marchio CE"
-                End If
+                    If readerpresente(19).ToString() = "SI" Then
+                        ' Selecting the item raises SelectedIndexChanged, which copies the two-letter
+                        ' code "AD" into TextBox2.
+                        ComboBox2.SelectedItem = "AD - Marchio CE"
+                    End If
 
-                ' The description is assigned last because this assignment raises TextChanged
-                ' again. The nested call repeats the lookup only if the description itself is a
-                ' valid 13- or 12-digit code.
-                TextBox1.Text = readerpresente(3).ToString() ''DESCRIZIONE''
-
-                readerpresente.Close()
+                    ' The description is assigned last because this assignment raises TextChanged
+                    ' again. The nested call repeats the lookup only if the description itself is a
+                    ' valid 13- or 12-digit code.
+                    TextBox1.Text = readerpresente(3).ToString() ''DESCRIZIONE''
+                Finally
+                    readerpresente.Close()
+                    If objConnection.State = ConnectionState.Open Then objConnection.Close()
+                End Try
 
             End If
 
@@ -563,18 +567,22 @@ errFound:
                 Dim commandselect As New OleDbCommand(comandopresenza, objConnection)
                 commandselect.Parameters.AddWithValue("?", TextBox1.Text)
                 Dim readerpresente As OleDbDataReader = commandselect.ExecuteReader
-                readerpresente.Read()
+                Try
+                    readerpresente.Read()
 
-                TextBox12.Text = readerpresente(0)
-                NumericUpDown1.Value = 1
-                NumericUpDown2.Value = readerpresente(9).ToString()
+                    TextBox12.Text = readerpresente(0)
+                    NumericUpDown1.Value = 1
+                    NumericUpDown2.Value = readerpresente(9).ToString()
 
-                If readerpresente(19).ToString() = "SI" Then
-                    ComboBox2.SelectedItem = "AD - Marchio CE"
-                End If
+                    If readerpresente(19).ToString() = "SI" Then
+                        ComboBox2.SelectedItem = "AD - Marchio CE"
+                    End If
 
-                TextBox1.Text = readerpresente(3).ToString() ''DESCRIZIONE''
-                readerpresente.Close()
+                    TextBox1.Text = readerpresente(3).ToString() ''DESCRIZIONE''
+                Finally
+                    readerpresente.Close()
+                    If objConnection.State = ConnectionState.Open Then objConnection.Close()
+                End Try
 
             End If
 
