@@ -4,8 +4,9 @@ Partial Public Class SistemaTSRapido
     Dim NewIDL As Integer
 
     ''' <summary>
-    ''' Saves the current receipt lines into StoricoListaVenditeVariazione as one operation.
-    ''' Material and customer lookups are done once, before the row loop.
+    ''' Saves the current receipt lines into StoricoListaVenditeVariazione as one operation, in one
+    ''' transaction. The customer lookup is done once, before the row loop; the material lookup is
+    ''' done for each row.
     ''' </summary>
     Private Sub SalvaVariazione()
 
@@ -38,31 +39,13 @@ Partial Public Class SistemaTSRapido
 
         ' The next operation ID is one above the highest stored ID. Every line inserted by this
         ' save shares it as IDOperazione.
-        NewIDL = rdr(0) + 1
+        If IsDBNull(rdr(0)) Then
+            NewIDL = 1
+        Else
+            NewIDL = rdr(0) + 1
+        End If
 
         rdr.Close()
-
-            ' If no Materiale row matches the item text, the error is swallowed and CBox8 and IVA
-            ' stay "".
-            Try
-
-                cmdText = "SELECT CodInterno,IVAConsigliata FROM Materiale WHERE Merce=?"
-
-                Dim cmd38 As New OleDb.OleDbCommand(cmdText, objConnection)
-                cmd38.Parameters.AddWithValue("?", TextBox12.Text)
-                Dim rdr38 As OleDb.OleDbDataReader = cmd38.ExecuteReader()
-
-                rdr38.Read()
-
-                CBox8 = rdr38(0)
-                IVA = rdr38(1)
-
-
-                rdr38.Close()
-
-            Catch ex As Exception
-
-            End Try
 
             ' If no Anagrafica row matches the card code, CodiceSpesa stays 0 and is stored as
             ' IDCliente.
@@ -74,9 +57,7 @@ Partial Public Class SistemaTSRapido
                 cmd38.Parameters.AddWithValue("?", TextBox20.Text)
                 Dim rdr38 As OleDb.OleDbDataReader = cmd38.ExecuteReader()
 
-                rdr38.Read()
-
-                CodiceSpesa = rdr38(0)
+                If rdr38.Read() Then CodiceSpesa = rdr38(0)
 
                 rdr38.Close()
 
@@ -85,8 +66,22 @@ Partial Public Class SistemaTSRapido
             End Try
 
             ' One INSERT per grid row. Column 1 is the description, 2 the quantity, 3 the unit
-            ' price and 4 the expense type.
+            ' price, 4 the expense type and 5 the goods ID. If an insert fails, none is kept.
+            Dim tr As OleDb.OleDbTransaction = objConnection.BeginTransaction()
+            Try
             For i As Integer = 0 To DataGridView2.Rows.Count - 1
+                ' If no Materiale row matches the row's goods, CBox8 and IVA stay "".
+                CBox8 = ""
+                IVA = ""
+                Dim cmd38 As New OleDb.OleDbCommand("SELECT CodInterno,IVAConsigliata FROM Materiale WHERE Merce=?", objConnection, tr)
+                cmd38.Parameters.AddWithValue("?", Convert.ToString(Me.DataGridView2.Item(5, i).Value))
+                Dim rdr38 As OleDb.OleDbDataReader = cmd38.ExecuteReader()
+                If rdr38.Read() Then
+                    CBox8 = rdr38(0)
+                    IVA = rdr38(1)
+                End If
+                rdr38.Close()
+
                 cmdText = "INSERT INTO StoricoListaVenditeVariazione (IDOperazione,IDMerce,Descrizione,"
                 cmdText += "Qta,PrezzoUnitario,CodiceInterno,"
                 cmdText += "CH,IVA,DataLista,ModPag,"
@@ -105,9 +100,9 @@ Partial Public Class SistemaTSRapido
             cmdText += "?,?,?,?,?)"
                 ' OleDb binds "?" by position, not by name. The 13 AddWithValue calls below must
                 ' stay in the same order as the 13 placeholders.
-                cmd = New OleDb.OleDbCommand(cmdText, objConnection)
+                cmd = New OleDb.OleDbCommand(cmdText, objConnection, tr)
                 cmd.Parameters.AddWithValue("?", NewIDL)
-                cmd.Parameters.AddWithValue("?", Me.TextBox12.Text)
+                cmd.Parameters.AddWithValue("?", Convert.ToString(Me.DataGridView2.Item(5, i).Value))
                 cmd.Parameters.AddWithValue("?", Me.DataGridView2.Item(1, i).Value.ToString())
                 cmd.Parameters.AddWithValue("?", Me.DataGridView2.Item(2, i).Value)
                 cmd.Parameters.AddWithValue("?", Convert.ToString(Me.DataGridView2.Item(3, i).Value))
@@ -122,6 +117,12 @@ Partial Public Class SistemaTSRapido
                 Dim RIS As OleDb.OleDbDataAdapter
                 RIS = cmd.ExecuteScalar()
             Next
+            tr.Commit()
+            Catch
+                tr.Rollback()
+                objConnection.Close()
+                Throw
+            End Try
 
         If objConnection.State = ConnectionState.Open Then
             objConnection.Close()
