@@ -30,20 +30,6 @@ Partial Public Class SistemaTSRapido
         If objConnection.State = ConnectionState.Closed Then
             objConnection.Open()
         End If
-        If TextBox12.Text > "0" Then
-            Querystring = "SELECT CodInterno,IVAconsigliata FROM Materiale WHERE Merce=?"
-            Dim LeggiCH As New OleDb.OleDbCommand(Querystring, objConnection)
-            LeggiCH.Parameters.AddWithValue("?", TextBox12.Text)
-            Dim ReadCH As OleDb.OleDbDataReader = LeggiCH.ExecuteReader()
-            ReadCH.Read()
-            CodCHmerce = ReadCH(0)
-            IVAmerce = ReadCH(1)
-            ReadCH.Close()
-        Else
-            CodCHmerce = "00000"
-            IVAmerce = "0"
-        End If
-
         Querystring = "SELECT count(*) FROM Anagrafica WHERE CodiceFiscale='" & TextBox20.Text.Replace("'", "''") & "'"
         LeggiQuestoCliente = New OleDb.OleDbCommand(Querystring, objConnection)
         ReadAllCliente = LeggiQuestoCliente.ExecuteReader()
@@ -76,6 +62,21 @@ Partial Public Class SistemaTSRapido
         End If
 
         For i As Integer = 0 To DataGridView2.Rows.Count - 1
+            ' Each row's goods ID is in grid column 5. A row with no goods, or whose goods have no
+            ' Materiale row, is saved with code 00000 and VAT 0.
+            CodCHmerce = "00000"
+            IVAmerce = "0"
+            If ("" & DataGridView2.Item(5, i).Value) > "0" Then
+                Querystring = "SELECT CodInterno,IVAconsigliata FROM Materiale WHERE Merce=?"
+                Dim LeggiCH As New OleDb.OleDbCommand(Querystring, objConnection)
+                LeggiCH.Parameters.AddWithValue("?", "" & DataGridView2.Item(5, i).Value)
+                Dim ReadCH As OleDb.OleDbDataReader = LeggiCH.ExecuteReader()
+                If ReadCH.Read() Then
+                    CodCHmerce = ReadCH(0)
+                    IVAmerce = ReadCH(1)
+                End If
+                ReadCH.Close()
+            End If
             Querystring = "INSERT INTO StoricoListaVendite (IDLista,IDMerce,Descrizione,"
             Querystring = Querystring & "Qta,PrezzoUnitario,CodiceInterno,"
             Querystring = Querystring & "CH,IVA,DataLista,ModPag,"
@@ -85,7 +86,7 @@ Partial Public Class SistemaTSRapido
             Querystring = Querystring & "'S','" & IVAmerce & "','" & Me.DateTimePicker1.Value.Date.ToString.Substring(0, 10) & "','Contanti',"
             Querystring = Querystring & "'" & TextBox23.Text.Replace("'", "''") & "'," & PosizioneContrib & ",'" & TextBox20.Text.Replace("'", "''") & "','" & ("" & DataGridView2.Item(4, i).Value).Replace("'", "''") & "','" & TextBox21.Text.Replace("'", "''") & "')"
             Dim InsdalWebStorico As New OleDb.OleDbCommand(Querystring, objConnection)
-            InsdalWebStorico.Parameters.AddWithValue("?", TextBox12.Text)
+            InsdalWebStorico.Parameters.AddWithValue("?", "" & DataGridView2.Item(5, i).Value)
             InsdalWebStorico.Parameters.AddWithValue("?", DataGridView2.Item(2, i).Value)
             Dim EsegueInsdalWebStorico As OleDb.OleDbDataAdapter = InsdalWebStorico.ExecuteScalar
         Next
@@ -114,9 +115,12 @@ Partial Public Class SistemaTSRapido
             Dim Query = "SELECT IDLista FROM StoricoListaVendite WHERE NumScontrino='" & TextBox23.Text.Replace("'", "''") & "' AND DataLista=#" & strData & "# AND NumeroCassa='" & TextBox21.Text.Replace("'", "''") & "' "
             Dim LeggiNewIDL As New OleDb.OleDbCommand(Query, objConnection)
             Dim LeggiTuttiNewIDL As OleDb.OleDbDataReader = LeggiNewIDL.ExecuteReader()
-            LeggiTuttiNewIDL.Read()
-            NewIDL = LeggiTuttiNewIDL(0)
-            LeggiTuttiNewIDL.Close()
+            Try
+                LeggiTuttiNewIDL.Read()
+                NewIDL = LeggiTuttiNewIDL(0)
+            Finally
+                LeggiTuttiNewIDL.Close()
+            End Try
         Catch ex As Exception
             NewIDL = 0
         End Try
@@ -400,6 +404,9 @@ Partial Public Class SistemaTSRapido
             Return intIDerr
         Catch exception As Exception
             MsgBox(exception.Message.ToString(), vbCritical)
+            If objConnection.State = ConnectionState.Open Then
+                objConnection.Close()
+            End If
             Return 0
         Finally
             objws.Abort()
