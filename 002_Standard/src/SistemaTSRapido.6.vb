@@ -66,6 +66,9 @@ Partial Public Class SistemaTSRapido
                 Dim File2 As New FileStream(Application.StartupPath & "\SistemaTS\Errore-730MEF-prot." & nroProtocollo & ".zip", FileMode.Create, FileAccess.Write)
                 File2.Write(data, 0, data.Length)
                 File2.Close()
+                If IO.File.Exists(Application.StartupPath & "\SistemaTS\" & nroProtocollo & ".csv") Then
+                    IO.File.Delete(Application.StartupPath & "\SistemaTS\" & nroProtocollo & ".csv")
+                End If
                 UnZipSystem(Application.StartupPath & "\SistemaTS\Errore-730MEF-prot." & nroProtocollo & ".zip")
                 ' These are cleared only on this path.
                 CodER = ""
@@ -112,11 +115,11 @@ Partial Public Class SistemaTSRapido
                 Dim ErrCalcoloXsd() As WsDettaglioErrori.dettaglioEsitoNegativo
                 ErrCalcoloXsd = datiOutput.esitiNegativi
                 CodER = ErrCalcoloXsd(0).codice
-                DesER = sMsgErr.ToString
                 sMsgErr.AppendLine("Il file CSV non è disponibile")
                 sMsgErr.AppendLine("==================================")
                 sMsgErr.AppendLine("CODICE: " & ErrCalcoloXsd(0).codice)
                 sMsgErr.AppendLine("DESCRIZIONE: " & ErrCalcoloXsd(0).descrizione)
+                DesER = sMsgErr.ToString
                 MessageBox.Show(sMsgErr.ToString, "Messaggio di errore", MessageBoxButtons.OK, MessageBoxIcon.Error)
             End If
         Catch ex As System.ServiceModel.EndpointNotFoundException
@@ -196,14 +199,15 @@ Partial Public Class SistemaTSRapido
         Dim output As WsRicevutaPdf730.datiOutput = New WsRicevutaPdf730.datiOutput
         Dim input As WsRicevutaPdf730.datiInput = New WsRicevutaPdf730.datiInput
 
-        input.pinCode = CifraPinCode(PinCodeP)
-        ' This uses the protocol held in the field, not a parameter.
-        input.protocollo = sProtocollo
+        Try
+            ' A missing or unreadable SanitelCF.cer throws here and is reported below.
+            input.pinCode = CifraPinCode(PinCodeP)
+            ' This uses the protocol held in the field, not a parameter.
+            input.protocollo = sProtocollo
 
 #Disable Warning BC42016 ' Conversione da "Boolean" a "RemoteCertificateValidationCallback".
-        System.Net.ServicePointManager.ServerCertificateValidationCallback = Function(sende, certificate, chain, sslPolicyErrors) sslPolicyErrors = System.Net.Security.SslPolicyErrors.None
+            System.Net.ServicePointManager.ServerCertificateValidationCallback = Function(sende, certificate, chain, sslPolicyErrors) sslPolicyErrors = System.Net.Security.SslPolicyErrors.None
 #Enable Warning BC42016 ' Conversione da "Boolean" a "RemoteCertificateValidationCallback".
-        Try
 
             output = ws.RicevutaPdf(input)
             If output.esitoChiamata = 0 Then
@@ -280,9 +284,13 @@ Partial Public Class SistemaTSRapido
             ' Each click inserts a new row rather than updating an existing one.
             Dim comandosqlDt As Object = "INSERT INTO SistemaTSCassa (NumeroCassa) VALUES (?)"
             Dim ocmdExistsDt As OleDbCommand = New System.Data.OleDb.OleDbCommand(comandosqlDt, oleConta)
-            ocmdExistsDt.Parameters.AddWithValue("?", TextBox21.Text)
-            Dim ocmdExistsDtx As OleDbDataAdapter = ocmdExistsDt.ExecuteScalar
-            If oleConta.State = ConnectionState.Open Then oleConta.Close()
+            Try
+                ocmdExistsDt.Parameters.AddWithValue("?", TextBox21.Text)
+                Dim ocmdExistsDtx As OleDbDataAdapter = ocmdExistsDt.ExecuteScalar
+            Finally
+                ocmdExistsDt.Dispose()
+                If oleConta.State = ConnectionState.Open Then oleConta.Close()
+            End Try
             MsgBox("Il valore Cassa è stato impostato a " & TextBox21.Text, MsgBoxStyle.Information)
 
         Else
