@@ -52,7 +52,6 @@ Partial Public Class SistemaTSRegistratoreCassa
         Dim response As New WsRicevutaPdf730.datiOutput
         Dim request As New WsRicevutaPdf730.datiInput
 
-        request.pinCode = CifraPinCode(PinCodeP)
         request.protocollo = ProtocolloM
 
         ' This replaces the process-wide callback, so every later HTTPS call in the application
@@ -61,7 +60,7 @@ Partial Public Class SistemaTSRegistratoreCassa
                 Function(sende As Object, certificate As System.Security.Cryptography.X509Certificates.X509Certificate, chain As System.Security.Cryptography.X509Certificates.X509Chain, sslPolicyErrors As System.Net.Security.SslPolicyErrors) sslPolicyErrors = System.Net.Security.SslPolicyErrors.None)
 
         Try
-
+            request.pinCode = CifraPinCode(PinCodeP)
             response = wsRicevutaPdf730Client.RicevutaPdf(request)
 
             ' Any nonzero esitoChiamata counts as not ready. A call that throws is counted in
@@ -72,8 +71,6 @@ Partial Public Class SistemaTSRegistratoreCassa
                 ' A PDF already saved for this protocol is skipped and counted in neither total,
                 ' so repeated requests do not inflate PDFpronti.
                 If Not File.Exists(Cartella & "\" & "Esito_" & ProtocolloM & ".pdf") Then
-                    PDFpronti = PDFpronti + 1
-
                     Dim buffer() As Byte = response.esitiPositivi.dettagliEsito.pdf
                     Dim writer As New FileStream(Cartella & "\" & "Esito_" & ProtocolloM & ".pdf", FileMode.Create)
 
@@ -82,6 +79,8 @@ Partial Public Class SistemaTSRegistratoreCassa
                     Finally
                         writer.Close()
                     End Try
+                    ' Counted once the PDF is saved, so a missing or unwritten PDF is not ready.
+                    PDFpronti = PDFpronti + 1
 
                 End If
 
