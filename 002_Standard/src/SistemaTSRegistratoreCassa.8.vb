@@ -108,6 +108,8 @@ Partial Public Class SistemaTSRegistratoreCassa
                 SpaziImporti = "  "
             Case 4
                 SpaziImporti = "   "
+            Case Else
+                SpaziImporti = Space(Math.Max(0, 7 - Principale.ControlloDecimali(DataGridView6.Item(5, DataGridView6.CurrentRow.Index).Value).ToString.Length))
         End Select
         TestoScontrino = TestoScontrino & " Tipo Spesa (AD)                   €" & SpaziImporti & Principale.ControlloDecimali(DataGridView6.Item(5, DataGridView6.CurrentRow.Index).Value) & vbCrLf
         ' The * 1 turns the returned value into a number before it is added to the Double total.
@@ -122,6 +124,8 @@ Partial Public Class SistemaTSRegistratoreCassa
                 SpaziImporti = "  "
             Case 4
                 SpaziImporti = "   "
+            Case Else
+                SpaziImporti = Space(Math.Max(0, 7 - Principale.ControlloDecimali(TotaleImporto).ToString.Length))
         End Select
         TestoScontrino = TestoScontrino & " Totale                            €" & SpaziImporti & Principale.ControlloDecimali(Math.Round(TotaleImporto, 2)) & vbCrLf
         TestoScontrino = TestoScontrino & vbCrLf
@@ -291,15 +295,18 @@ Partial Public Class SistemaTSRegistratoreCassa
             ' OLE DB binds ? placeholders by position, not by name, so CodEsito must be added
             ' before Protocollo. TabCassa comes from the selected register radio button and is
             ' empty until one is checked.
-            Dim CMDX = New OleDbCommand("UPDATE " & TabCassa & " SET CodEsito=? WHERE Protocollo=?", objConnection)
-            ' A Nothing result is stored as an empty string.
-            CMDX.Parameters.AddWithValue("@CodEsito", If(Codice, ""))
-            CMDX.Parameters.AddWithValue("@Protocollo", TextBox54.Text)
-            ' The UPDATE returns no row; ExecuteScalar is used only to run it.
-            Dim RS = CMDX.ExecuteScalar
-            If objConnection.State = ConnectionState.Open Then
-                objConnection.Close()
-            End If
+            Try
+                Dim CMDX = New OleDbCommand("UPDATE " & TabCassa & " SET CodEsito=? WHERE Protocollo=?", objConnection)
+                ' A Nothing result is stored as an empty string.
+                CMDX.Parameters.AddWithValue("@CodEsito", If(Codice, ""))
+                CMDX.Parameters.AddWithValue("@Protocollo", TextBox54.Text)
+                ' The UPDATE returns no row; ExecuteScalar is used only to run it.
+                Dim RS = CMDX.ExecuteScalar
+            Finally
+                If objConnection.State = ConnectionState.Open Then
+                    objConnection.Close()
+                End If
+            End Try
             MsgBox("Richiesta Terminata. Esito: " & Codice, MsgBoxStyle.Information)
         End If
     End Sub
@@ -362,7 +369,6 @@ Partial Public Class SistemaTSRegistratoreCassa
         Dim Risultato As New WsRicevutaPdf730.datiOutput
         Dim Singoli As New WsRicevutaPdf730.datiInput
 
-        Singoli.pinCode = CifraPinCode(PinCodeP)
         Singoli.protocollo = TextBox54.Text
 
         ' This ServicePointManager setting is static, so it applies to every later HTTPS
@@ -371,6 +377,7 @@ Partial Public Class SistemaTSRegistratoreCassa
         ServicePointManager.ServerCertificateValidationCallback = New System.Net.Security.RemoteCertificateValidationCallback(AddressOf ControllaCertificato)
         ' invocazione servizio
         Try
+            Singoli.pinCode = CifraPinCode(PinCodeP)
             Risultato = client.RicevutaPdf(Singoli)
 
             '      -output chiamta corretto
