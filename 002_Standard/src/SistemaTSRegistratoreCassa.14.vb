@@ -147,11 +147,14 @@ Partial Public Class SistemaTSRegistratoreCassa
             Exit Sub
         End If
         If objConnection.State = ConnectionState.Closed Then objConnection.Open()
-        Dim comando As New OleDbCommand("UPDATE " & TabCassa & " SET Inviato=? WHERE ID=?", objConnection)
-        comando.Parameters.AddWithValue("?", If(RadioButton22.Checked, 1, 0))
-        comando.Parameters.AddWithValue("?", TextBox55.Text)
-        comando.ExecuteNonQuery()
-        objConnection.Close()
+        Try
+            Dim comando As New OleDbCommand("UPDATE " & TabCassa & " SET Inviato=? WHERE ID=?", objConnection)
+            comando.Parameters.AddWithValue("?", If(RadioButton22.Checked, 1, 0))
+            comando.Parameters.AddWithValue("?", TextBox55.Text)
+            comando.ExecuteNonQuery()
+        Finally
+            objConnection.Close()
+        End Try
         MsgBox("Il documento è stato modificato.", MsgBoxStyle.Information)
         RiempiListaDaTABCassa()
     End Sub
@@ -167,14 +170,17 @@ Partial Public Class SistemaTSRegistratoreCassa
         End If
         If MsgBox("Modificare tutti i documenti" & If(SoloDaInoltrare, " 'Da Inoltrare'", "") & " dell'elenco visualizzato?", MsgBoxStyle.YesNo) <> MsgBoxResult.Yes Then Exit Sub
         If objConnection.State = ConnectionState.Closed Then objConnection.Open()
-        For i As Integer = 0 To DataGridView6.RowCount - 1
-            If SoloDaInoltrare AndAlso DataGridView6.Item(6, i).Value <> "Da Inoltrare" Then Continue For
-            Dim comando As New OleDbCommand("UPDATE " & TabCassa & " SET " & Colonna & "=? WHERE ID=?", objConnection)
-            comando.Parameters.AddWithValue("?", Valore(i))
-            comando.Parameters.AddWithValue("?", DataGridView6.Item(0, i).Value)
-            comando.ExecuteNonQuery()
-        Next
-        objConnection.Close()
+        Try
+            For i As Integer = 0 To DataGridView6.RowCount - 1
+                If SoloDaInoltrare AndAlso DataGridView6.Item(6, i).Value <> "Da Inoltrare" Then Continue For
+                Dim comando As New OleDbCommand("UPDATE " & TabCassa & " SET " & Colonna & "=? WHERE ID=?", objConnection)
+                comando.Parameters.AddWithValue("?", Valore(i))
+                comando.Parameters.AddWithValue("?", DataGridView6.Item(0, i).Value)
+                comando.ExecuteNonQuery()
+            Next
+        Finally
+            objConnection.Close()
+        End Try
         MsgBox("Operazione Terminata!", MsgBoxStyle.Information)
         RiempiListaDaTABCassa()
     End Sub
@@ -240,11 +246,14 @@ Partial Public Class SistemaTSRegistratoreCassa
             If Protocollo <> "" Then
                 Dim Esito As String = RecuperaDettaglioErroreCassa(Protocollo)
                 If objConnection.State = ConnectionState.Closed Then objConnection.Open()
-                Dim comando As New OleDbCommand("UPDATE " & TabCassa & " SET CodEsito=? WHERE Protocollo=?", objConnection)
-                comando.Parameters.AddWithValue("?", If(Esito, ""))
-                comando.Parameters.AddWithValue("?", Protocollo)
-                comando.ExecuteNonQuery()
-                objConnection.Close()
+                Try
+                    Dim comando As New OleDbCommand("UPDATE " & TabCassa & " SET CodEsito=? WHERE Protocollo=?", objConnection)
+                    comando.Parameters.AddWithValue("?", If(Esito, ""))
+                    comando.Parameters.AddWithValue("?", Protocollo)
+                    comando.ExecuteNonQuery()
+                Finally
+                    objConnection.Close()
+                End Try
             End If
             ProgressBar7.Value += 1
         Next
