@@ -97,6 +97,7 @@ Partial Public Class SistemaTSUtility
             Exit Sub
         End If
 
+        Dim excel As Object = Nothing
         Try
 
             ColonnaDocumento = CalcolaColonna(TextBox70.Text)
@@ -109,7 +110,7 @@ Partial Public Class SistemaTSUtility
                 ColonnaNominativo = CalcolaColonna(TextBox74.Text)
             End If
 
-            Dim excel As Object = CreateObject("Excel.Application")
+            excel = CreateObject("Excel.Application")
             Dim libro As Object = excel.Workbooks.Open(TextBox68.Text)
             Dim foglio As Object = libro.Worksheets(1)
             foglio.activate()
@@ -226,6 +227,7 @@ Partial Public Class SistemaTSUtility
 
             libro.close()
             excel.quit()
+            excel = Nothing
 
             Dim Mesemod As String = ""
             Dim Giornomod As String = ""
@@ -263,6 +265,10 @@ Partial Public Class SistemaTSUtility
             ProgressBar4.Value = 0
 
         Catch ex As Exception
+            If excel IsNot Nothing Then
+                excel.Workbooks.Close()
+                excel.quit()
+            End If
             MsgBox(ex.ToString, MsgBoxStyle.Critical)
         End Try
 
