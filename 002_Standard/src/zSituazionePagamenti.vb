@@ -71,7 +71,7 @@ Public Class zSituazionePagamenti
                 DataGridView4.Rows(i).Cells(4).Value = mySqlDataReader.Item(6).ToString + mySqlDataReader.Item(7).ToString + mySqlDataReader.Item(8).ToString + mySqlDataReader.Item(9).ToString
                 ' Only the exact value "S" marks the entry as settled (green); any other value
                 ' colours the whole row red.
-                If mySqlDataReader.Item(11) = "S" Then
+                If mySqlDataReader.Item(11).ToString = "S" Then
                     For a = 0 To 4
                         DataGridView4(a, i).Style.ForeColor = Color.Green
                     Next
