@@ -292,6 +292,7 @@ Partial Public Class VerificaInventario
     Private Sub ComboBox2_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox2.SelectedIndexChanged
         ' The control list is loaded first, then the base list is reloaded only when DataGridView1
         ' already has rows, so ConfrontaElenchi compares the lists as just loaded.
+        If ComboBox2.SelectedIndex < 0 Then Exit Sub
         CaricaElencoControllo(ComboBox2.SelectedIndex)
         If DataGridView1.RowCount > 0 Then
             CaricaElencoBase(ComboBox1.SelectedIndex)
