@@ -162,8 +162,8 @@ Partial Public Class zStampabusta
                     .Item(2, g).Value = reader.Item(2)
                     ' Keeps only the first 10 characters, which is the date part when the date is
                     ' written with a two-digit day and month and a four-digit year. A shorter text
-                    ' throws.
-                    .Item(3, g).Value = reader.Item(3).ToString.Substring(0, 10)
+                    ' is shown as it is.
+                    .Item(3, g).Value = Strings.Left(reader.Item(3).ToString, 10)
                     .Item(4, g).Value = reader.Item(4)
                     .Item(6, g).Value = reader.Item(5)
                     .Item(7, g).Value = reader.Item(6)
