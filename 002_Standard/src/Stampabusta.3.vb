@@ -322,7 +322,7 @@ Partial Public Class Stampabusta
 
             ' 154,267 is the scaled centre of the left diagram, since 83*1.19+55 ≈ 154 and
             ' 88*1.1+170 ≈ 267.
-            If x1DX = 0 Then
+            If assedx = 0 Then
                 x1DX = 154
                 y1DX = 267
             End If
@@ -419,28 +419,28 @@ Partial Public Class Stampabusta
 
             'DI (L) DX:____ SX:____
             'DI (V) DX:____ SX:____
-            If dl_DIDV <> "" And dl_DISV <> "" Then
-                e.Graphics.DrawString("DI (L) DX:" & dl_DIDV & " ; SX:" & dl_DISV, arialfontb, Brushes.Black, 50, 280)
-            End If
-            If dl_DIDV = "" And dl_DISV <> "" Then
-                e.Graphics.DrawString("DI (L) DX:____ ; SX:" & dl_DISV, arialfontb, Brushes.Black, 50, 280)
-            End If
-            If dl_DIDV <> "" And dl_DISV = "" Then
-                e.Graphics.DrawString("DI (L) DX:" & dl_DIDV & " ; SX:____", arialfontb, Brushes.Black, 50, 280)
-            End If
-            If dl_DIDV = "" And dl_DISV = "" Then
-                e.Graphics.DrawString("DI (L) DX:____ ; SX:____", arialfontb, Brushes.Black, 50, 280)
-            End If
             If dl_DIDL <> "" And dl_DISL <> "" Then
-                e.Graphics.DrawString("DI (V) DX:" & dl_DIDL & " ; SX:" & dl_DISL, arialfontb, Brushes.Black, 260, 280)
+                e.Graphics.DrawString("DI (L) DX:" & dl_DIDL & " ; SX:" & dl_DISL, arialfontb, Brushes.Black, 50, 280)
             End If
             If dl_DIDL = "" And dl_DISL <> "" Then
-                e.Graphics.DrawString("DI (V) DX:____ ; SX:" & dl_DISL, arialfontb, Brushes.Black, 260, 280)
+                e.Graphics.DrawString("DI (L) DX:____ ; SX:" & dl_DISL, arialfontb, Brushes.Black, 50, 280)
             End If
             If dl_DIDL <> "" And dl_DISL = "" Then
-                e.Graphics.DrawString("DI (V) DX:" & dl_DIDL & " ; SX:____", arialfontb, Brushes.Black, 260, 280)
+                e.Graphics.DrawString("DI (L) DX:" & dl_DIDL & " ; SX:____", arialfontb, Brushes.Black, 50, 280)
             End If
             If dl_DIDL = "" And dl_DISL = "" Then
+                e.Graphics.DrawString("DI (L) DX:____ ; SX:____", arialfontb, Brushes.Black, 50, 280)
+            End If
+            If dl_DIDV <> "" And dl_DISV <> "" Then
+                e.Graphics.DrawString("DI (V) DX:" & dl_DIDV & " ; SX:" & dl_DISV, arialfontb, Brushes.Black, 260, 280)
+            End If
+            If dl_DIDV = "" And dl_DISV <> "" Then
+                e.Graphics.DrawString("DI (V) DX:____ ; SX:" & dl_DISV, arialfontb, Brushes.Black, 260, 280)
+            End If
+            If dl_DIDV <> "" And dl_DISV = "" Then
+                e.Graphics.DrawString("DI (V) DX:" & dl_DIDV & " ; SX:____", arialfontb, Brushes.Black, 260, 280)
+            End If
+            If dl_DIDV = "" And dl_DISV = "" Then
                 e.Graphics.DrawString("DI (V) DX:____ ; SX:____", arialfontb, Brushes.Black, 260, 280)
             End If
         Else
