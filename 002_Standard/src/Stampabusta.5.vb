@@ -407,7 +407,7 @@ Partial Public Class Stampabusta
             datar = datar1.Month & "/" & datar1.Day & "/" & datar1.Year
             ' The reminder is set at hour 9 and tagged "Acconto" and "Riscossione". Buste holds
             ' the order ID, so the reminder links back to it.
-            Data = "INSERT INTO Scadenzario (Data,Orario,Campo1,Campo2,Campo3,Nota1,Nota2,Nota3,Nota4,Datainserimento,Campo4,Campo5,Campo6,Cliente,Buste) VALUES (#" & datar & "#,9,?,'Acconto','',?,'','','',#" & dates(0) & "#,?,'" & "Riscossione" & "','',?,?)"
+            Data = "INSERT INTO Scadenzario (Data,Orario,Campo1,Campo2,Campo3,Nota1,Nota2,Nota3,Nota4,Datainserimento,Campo4,Campo5,Campo6,Cliente,Buste) VALUES (#" & datar & "#,9,?,'Acconto','',?,'','','',#" & DateTimePicker1.Value.Month & "/" & DateTimePicker1.Value.Day & "/" & DateTimePicker1.Value.Year & "#,?,'" & "Riscossione" & "','',?,?)"
             Dim cmd9 As New OleDbCommand(Data, objConnection)
             cmd9.Parameters.AddWithValue("?", utente1)
             cmd9.Parameters.AddWithValue("?", "Busta in lavorazione (Acconto:€" & TextBox11.Text & ")")
