@@ -292,8 +292,8 @@ Partial Public Class zStampabusta
             ' the centre (154,267). For 0°: x = 163*1.19+55 → 249 and y = 267.
             x1 = Int(83 + assesen * 80) * 1.19 + 55
             y1 = Int(88 - assecos * 88) * 1.1 + 170
-            ' (154,267) is the diagram centre, so a zero x1 collapses the line to a point.
-            If x1 = 0 Then
+            ' (154,267) is the diagram centre, so an axis of 0 collapses the line to a point.
+            If asse = 0 Then
                 x1 = 2 * 77
                 y1 = 3 * 89
             End If
@@ -388,28 +388,28 @@ Partial Public Class zStampabusta
             e.Graphics.DrawString(AsseSVi, Font, Brushes.Black, 440 - AsseSVi.ToString.Length * 10, 395)
             ' Each pupil distance falls back to "____" when it is empty, giving four cases per
             ' line.
-            If DMXdefv <> "" And DMXsx <> "" Then
-                e.Graphics.DrawString("DI (L) DX:" & DMXdefv & " ; SX:" & DMXsx, FontStampaCliente, Brushes.Black, 50, 280)
-            End If
-            If DMXdefv = "" And DMXsx <> "" Then
-                e.Graphics.DrawString("DI (L) DX:" & "____ ; SX:" & DMXsx, FontStampaCliente, Brushes.Black, 50, 280)
-            End If
-            If DMXdefv <> "" And DMXsx = "" Then
-                e.Graphics.DrawString("DI (L) DX:" & DMXdefv & " ; SX:" & "____", FontStampaCliente, Brushes.Black, 50, 280)
-            End If
-            If DMXdefv = "" And DMXsx = "" Then
-                e.Graphics.DrawString("DI (L) DX:" & "____ ; SX:" & "____", FontStampaCliente, Brushes.Black, 50, 280)
-            End If
             If DsomDx <> "" And Dsomsx <> "" Then
-                e.Graphics.DrawString("DI (V) DX:" & DsomDx & " ; SX:" & Dsomsx, FontStampaCliente, Brushes.Black, 260, 280)
+                e.Graphics.DrawString("DI (L) DX:" & DsomDx & " ; SX:" & Dsomsx, FontStampaCliente, Brushes.Black, 50, 280)
             End If
             If DsomDx = "" And Dsomsx <> "" Then
-                e.Graphics.DrawString("DI (V) DX:" & "____ ; SX:" & Dsomsx, FontStampaCliente, Brushes.Black, 260, 280)
+                e.Graphics.DrawString("DI (L) DX:" & "____ ; SX:" & Dsomsx, FontStampaCliente, Brushes.Black, 50, 280)
             End If
             If DsomDx <> "" And Dsomsx = "" Then
-                e.Graphics.DrawString("DI (V) DX:" & DsomDx & " ; SX:" & "____", FontStampaCliente, Brushes.Black, 260, 280)
+                e.Graphics.DrawString("DI (L) DX:" & DsomDx & " ; SX:" & "____", FontStampaCliente, Brushes.Black, 50, 280)
             End If
             If DsomDx = "" And Dsomsx = "" Then
+                e.Graphics.DrawString("DI (L) DX:" & "____ ; SX:" & "____", FontStampaCliente, Brushes.Black, 50, 280)
+            End If
+            If DMXdefv <> "" And DMXsx <> "" Then
+                e.Graphics.DrawString("DI (V) DX:" & DMXdefv & " ; SX:" & DMXsx, FontStampaCliente, Brushes.Black, 260, 280)
+            End If
+            If DMXdefv = "" And DMXsx <> "" Then
+                e.Graphics.DrawString("DI (V) DX:" & "____ ; SX:" & DMXsx, FontStampaCliente, Brushes.Black, 260, 280)
+            End If
+            If DMXdefv <> "" And DMXsx = "" Then
+                e.Graphics.DrawString("DI (V) DX:" & DMXdefv & " ; SX:" & "____", FontStampaCliente, Brushes.Black, 260, 280)
+            End If
+            If DMXdefv = "" And DMXsx = "" Then
                 e.Graphics.DrawString("DI (V) DX:" & "____ ; SX:" & "____", FontStampaCliente, Brushes.Black, 260, 280)
             End If
 
