@@ -91,7 +91,9 @@ Partial Public Class zStampabusta
             Dim strLogoOttico As String = x(10)
             If File.Exists(strLogoOttico) = True Then
                 'se il logo esiste 
-                e.Graphics.DrawImage(Image.FromFile(strLogoOttico), 50 + valore, 35, 100, 50)
+                Dim imgLogo As Image = Image.FromFile(strLogoOttico)
+                e.Graphics.DrawImage(imgLogo, 50 + valore, 35, 100, 50)
+                imgLogo.Dispose()
 
 
                 testo = x(1).ToString()
@@ -308,7 +310,7 @@ Partial Public Class zStampabusta
             ' 266.8 → 267, a horizontal line. Assigning to Integer rounds the Double.
             AssDXX = Int(83 + (Coseno1 * 80)) * 1.19 + 55
             AssDXY = Int(88 - (Seno1 * 88)) * 1.1 + 170
-            If (AssDXX = 0) Then
+            If AsseDx = 0 Then
                 AssDXX = 154
                 AssDXY = 267
             End If
@@ -396,29 +398,29 @@ Partial Public Class zStampabusta
             e.Graphics.DrawString(AsseSV, fontTitoli, Brushes.Black, 440 - (AsseSV.ToString.Length * 10) + valore, 395)
             ' Exactly one of the four combinations matches, so a missing value is printed as a
             ' blank to fill in by hand.
-            If DIDV <> "" And DISV <> "" Then
-                e.Graphics.DrawString("DI (L) DX:" & DIDV & " ; SX:" & DISV, fontsottotitoli, Brushes.Black, 50 + valore, 280)
+            If DIDL <> "" And DISL <> "" Then
+                e.Graphics.DrawString("DI (L) DX:" & DIDL & " ; SX:" & DISL, fontsottotitoli, Brushes.Black, 50 + valore, 280)
             End If
-            If DIDV = "" And DISV <> "" Then
-                e.Graphics.DrawString("DI (L) DX:____ ; SX:" & DISV, fontsottotitoli, Brushes.Black, 50 + valore, 280)
+            If DIDL = "" And DISL <> "" Then
+                e.Graphics.DrawString("DI (L) DX:____ ; SX:" & DISL, fontsottotitoli, Brushes.Black, 50 + valore, 280)
             End If
-            If DIDV <> "" And DISV = "" Then
-                e.Graphics.DrawString("DI (L) DX:" & DIDV & " ; SX:____", fontsottotitoli, Brushes.Black, 50 + valore, 280)
+            If DIDL <> "" And DISL = "" Then
+                e.Graphics.DrawString("DI (L) DX:" & DIDL & " ; SX:____", fontsottotitoli, Brushes.Black, 50 + valore, 280)
             End If
-            If DIDV = "" And DISV = "" Then
+            If DIDL = "" And DISL = "" Then
                 e.Graphics.DrawString("DI (L) DX:____ ; SX:____", fontsottotitoli, Brushes.Black, 50 + valore, 280)
             End If
 
-            If DIDL <> "" And DISL <> "" Then
-                e.Graphics.DrawString("DI (V) DX:" & DIDL & " ; SX:" & DISL, fontsottotitoli, Brushes.Black, 260 + valore, 280)
+            If DIDV <> "" And DISV <> "" Then
+                e.Graphics.DrawString("DI (V) DX:" & DIDV & " ; SX:" & DISV, fontsottotitoli, Brushes.Black, 260 + valore, 280)
             End If
-            If DIDL = "" And DISL <> "" Then
-                e.Graphics.DrawString("DI (V) DX:____ ; SX:" & DISL, fontsottotitoli, Brushes.Black, 260 + valore, 280)
+            If DIDV = "" And DISV <> "" Then
+                e.Graphics.DrawString("DI (V) DX:____ ; SX:" & DISV, fontsottotitoli, Brushes.Black, 260 + valore, 280)
             End If
-            If DIDL <> "" And DISL = "" Then
-                e.Graphics.DrawString("DI (V) DX:" & DIDL & " ; SX:____", fontsottotitoli, Brushes.Black, 260 + valore, 280)
+            If DIDV <> "" And DISV = "" Then
+                e.Graphics.DrawString("DI (V) DX:" & DIDV & " ; SX:____", fontsottotitoli, Brushes.Black, 260 + valore, 280)
             End If
-            If DIDL = "" And DISL = "" Then
+            If DIDV = "" And DISV = "" Then
                 e.Graphics.DrawString("DI (V) DX:____ ; SX:____", fontsottotitoli, Brushes.Black, 260 + valore, 280)
             End If
 
@@ -626,7 +628,7 @@ Partial Public Class zStampabusta
             ' code looks for a comma, so it expects a culture that writes decimals with a comma.
             totale = TextBox6.Text * 1 + TextBox7.Text * 1 + TextBox8.Text * 1 + TextBox9.Text * 1 + TextBox10.Text * 1 'Montatura/dx/sx/trattamento/lavorazione
             If UBound(Split(CStr(totale * 1), ",")) = 1 Then
-                If totale.ToString.Substring(0, (totale * 1).ToString.IndexOf(",") + 2).LastIndexOf(",") = totale.ToString.Substring(0, (totale * 1).ToString.IndexOf(",") + 2).Length - 2 Then
+                If totale.ToString.LastIndexOf(",") = totale.ToString.Length - 2 Then
                     contatore11 = "0"
                 Else
                     If totale.ToString.Substring(0, (totale * 1).ToString.IndexOf(",") + 2).LastIndexOf(",") = totale.ToString.Substring(0, (totale * 1).ToString.IndexOf(",") + 2).Length - 1 Then
@@ -658,7 +660,7 @@ Partial Public Class zStampabusta
             ' The balance is the total less the deposit in TextBox11, recomputed inside each
             ' expression.
             If UBound(Split(totale - TextBox11.Text * 1, ",")) = 1 Then
-                If (totale - TextBox11.Text * 1).ToString.Substring(0, (totale - TextBox11.Text * 1).ToString.IndexOf(",") + 2).LastIndexOf(",") = (totale - TextBox11.Text * 1).ToString.Substring(0, (totale - TextBox11.Text * 1).ToString.IndexOf(",") + 2).Length - 2 Then
+                If (totale - TextBox11.Text * 1).ToString.LastIndexOf(",") = (totale - TextBox11.Text * 1).ToString.Length - 2 Then
                     contatore11 = "0"
                 Else
 
@@ -692,17 +694,19 @@ Partial Public Class zStampabusta
         righe = {"Domenica", "Lunedi", "Martedi", "Mercoledi", "Giovedi", "Venerdi", "Sabato"}
         If RadioButton3.Checked Then
             ' Substring(0, 10) keeps exactly the date part only when the short date has ten
-            ' characters, as with dd/MM/yyyy. Exit Sub skips the numbered variants below.
+            ' characters, as with dd/MM/yyyy. The numbered variants below are skipped.
             e.Graphics.DrawString("Data : " & righe(Date.Today.DayOfWeek) & ", " & Date.Now.Date.ToString.Substring(0, 10) & " - Busta N° " & "______", fontsottotitoli, Brushes.Black, 50 + valore, 770 - contatore1)
-            Exit Sub
-        End If
-        If RadioButton1.Checked Then
+        ElseIf RadioButton1.Checked Then
             ' RadioButton1 chooses whether TextBox3 or TextBox13 supplies the envelope number.
             e.Graphics.DrawString("Data : " & righe(Date.Today.DayOfWeek) & ", " & Date.Now.Date.ToString.Substring(0, 10) & " - Busta N° " & TextBox3.Text, fontsottotitoli, Brushes.Black, 50 + valore, 770 - contatore1)
         Else
             e.Graphics.DrawString("Data : " & righe(Date.Today.DayOfWeek) & ", " & Date.Now.Date.ToString.Substring(0, 10) & " - Busta N° " & TextBox13.Text, fontsottotitoli, Brushes.Black, 50 + valore, 770 - contatore1)
         End If
 
-
+        fontTitoli.Dispose()
+        fontsottotitoli.Dispose()
+        fontnormale.Dispose()
+        fontGrande.Dispose()
+        fontPiccolo.Dispose()
     End Sub
 End Class
