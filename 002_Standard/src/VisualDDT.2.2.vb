@@ -132,6 +132,10 @@ Partial Public Class VisualDDT
 
 sbagliato:
         If Err.Number <> 0 Then
+            If readerX IsNot Nothing AndAlso Not readerX.IsClosed Then readerX.Close()
+            If objConnection.State = ConnectionState.Open Then
+                objConnection.Close()
+            End If
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim path As String = Application.StartupPath & "\Error.log"
             Dim text() As String = {DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf}
@@ -359,6 +363,9 @@ sbagliatoproprio:
 
         ' A new dialog is built on every click, so each preview starts from the current page and
         ' row counts set above.
+        If PrintPreviewDialog1 IsNot Nothing Then
+            PrintPreviewDialog1.Dispose()
+        End If
         PrintPreviewDialog1 = New PrintPreviewDialog
         PrintPreviewDialog1.Document = PrintDocument1
 
