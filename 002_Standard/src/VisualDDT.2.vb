@@ -165,6 +165,9 @@ L0:
             NumPagine = CInt(Int((1 + (DataGridView1.Rows.Count / 20 - 0.01))))
         End If
 
+        If PrintPreviewDialog1 IsNot Nothing Then
+            PrintPreviewDialog1.Dispose()
+        End If
         PrintPreviewDialog1 = New PrintPreviewDialog
         PrintPreviewDialog1.Document = PrintDocument1
         ' An empty TextBox8 leaves the document on its default printer.
