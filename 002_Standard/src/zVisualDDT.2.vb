@@ -179,6 +179,9 @@ errore:
             ' gives Int(2.04) = 2 pages.
             NumPagine = Int(1 + (DataGridView1.Rows.Count / 20 - 0.01))
         End If
+        If PrintPreviewDialog1 IsNot Nothing Then
+            PrintPreviewDialog1.Dispose()
+        End If
         PrintPreviewDialog1 = New PrintPreviewDialog
         PrintPreviewDialog1.Document = PrintDocument1
         ' When the name is left empty, the document's current printer is kept.
