@@ -477,6 +477,8 @@ Partial Public Class VisualDDT
 ' real error shows the message and adds a line to Error.log in the startup folder.
 Errore:
         If Err.Number <> 0 Then
+            If objReader IsNot Nothing AndAlso Not objReader.IsClosed Then objReader.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             STARTC = 0
             ENDC = 0
             NumPagParziale = 1
