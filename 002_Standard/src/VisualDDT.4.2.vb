@@ -12,9 +12,10 @@ Partial Public Class VisualDDT
         On Error GoTo errorhandlerY
 
         ' The discount is read before the row is added, so an empty or non-numeric discount adds
-        ' no row.
+        ' no row. An error after the row is added removes it again in the error handler.
+        Dim riga As Integer = -1
         Dim sconto As Double = 1 * TextBox14.Text
-        DataGridView1.Rows.Add(1)
+        riga = DataGridView1.Rows.Add(1)
 
         Dim accisa
         ' Exactly one comma means the price already has a decimal part and is kept as typed. Any
@@ -61,6 +62,7 @@ Partial Public Class VisualDDT
 ' Normal completion also reaches this label, and Err.Number is 0 then, so nothing is logged.
 errorhandlerY:
         If Err.Number Then
+            If riga >= 0 Then DataGridView1.Rows.RemoveAt(riga)
             MsgBox("Unexpected error" & Err.Number.ToString() & " in Form " & Me.Name.ToString() & Chr(13) & Chr(10) & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim percorso As String = Application.StartupPath & "\Error.log"
             File.AppendAllText(percorso, System.DateTime.Now.Day.ToString & "/" & System.DateTime.Now.Month.ToString & "/" & System.DateTime.Now.Year.ToString & " Ora:" & System.DateTime.Now.Hour & ":" & System.DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & Chr(13) & Chr(10))
@@ -197,6 +199,8 @@ errorhandlerY:
         End If
 errorhandlerX:
         If Err.Number Then
+            If Not dr Is Nothing AndAlso Not dr.IsClosed Then dr.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString() & " in Form " & Me.Name.ToString() & Chr(13) & Chr(10) & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim percorso As String = Application.StartupPath & "\Error.log"
             File.AppendAllText(percorso, System.DateTime.Now.Day.ToString & "/" & System.DateTime.Now.Month.ToString & "/" & System.DateTime.Now.Year.ToString & " Ora:" & System.DateTime.Now.Hour & ":" & System.DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & Chr(13) & Chr(10))
