@@ -11,9 +11,11 @@ Partial Public Class VisualDDT
 
 
         ' The discount is read before the row is added, so an empty or non-numeric discount adds
-        ' no row.
+        ' no row; if a later step fails, the handler removes the row.
+        Dim rigaaggiunta As Boolean = False
         Dim sconto As Double = 1 * TextBox14.Text
         DataGridView1.Rows.Add(1)
+        rigaaggiunta = True
         Dim via As Object
         ' Exactly one comma keeps the price text as typed; otherwise ",00" is appended, so "25" is
         ' stored as "25,00".
@@ -57,6 +59,9 @@ Partial Public Class VisualDDT
         Exit Sub
 errorhandler:
         ' Err.Erl reports 0 unless statements carry numeric line labels.
+        If rigaaggiunta Then
+            DataGridView1.Rows.RemoveAt(DataGridView1.Rows.Count - 1)
+        End If
         If Err.Number <> 0 Then
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString() & vbNewLine & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim filePath As String = Application.StartupPath & "\Error.log"
@@ -211,6 +216,12 @@ errorhandler:
         Exit Sub
 
 errorhandler:
+        If objMyDataReaderRDP IsNot Nothing AndAlso Not objMyDataReaderRDP.IsClosed Then
+            objMyDataReaderRDP.Close()
+        End If
+        If objConnection.State = ConnectionState.Open Then
+            objConnection.Close()
+        End If
         If Err.Number <> 0 Then
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString() & vbNewLine & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim filePath As String = Application.StartupPath & "\Error.log"
