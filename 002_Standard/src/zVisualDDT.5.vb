@@ -8,9 +8,11 @@ Partial Public Class zVisualDDT
 
     Private Sub inserisciriga()
         On Error GoTo ErrorHandler
-        ' Every cell below is written to the last row, taken to be the one just added.
+        ' Every cell below is written to the last row, taken to be the one just added. An error
+        ' after the row is added removes it again in the handler.
+        Dim RIGA As Integer = -1
         Dim SCONTO As Double = 1 * TextBox14.Text
-        DataGridView1.Rows.Add(1)
+        RIGA = DataGridView1.Rows.Add(1)
         Dim VIRGOLA
         ' Exactly one comma leaves the text as typed; otherwise ",00" is appended, so "25" becomes
         ' "25,00" while "25,5" stays "25,5".
@@ -47,6 +49,7 @@ Partial Public Class zVisualDDT
         Exit Sub
 ErrorHandler:
         If Err.Number <> 0 Then
+            If RIGA >= 0 Then DataGridView1.Rows.RemoveAt(RIGA)
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim FILENAME As String = System.Windows.Forms.Application.StartupPath & "\Error.log"
             Dim ERRSTRING(17) As String
