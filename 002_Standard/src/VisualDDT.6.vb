@@ -24,6 +24,7 @@ Partial Public Class VisualDDT
         Dim objdataadapter1, objdataadapter2, objdataadapter3, objdataadapter4, objdataadapter5 As OleDbDataAdapter
         Dim myreader1, myreader2 As OleDbDataReader
         Dim ID As Integer
+        Dim trans As OleDbTransaction = Nothing
 
 
         Dim GIORNOA, ANNOA, MESEA As Integer
@@ -49,7 +50,7 @@ Partial Public Class VisualDDT
 
         ComboBox4.Text = ComboBox4.Text.Replace("'", "''")
 
-        stringasql = "UPDATE DDT SET (Numero=" & ComboBox7.Text & ",Giorno=" & GIORNO & ",Mese=" & ComboBox9.Text & ",Anno=" & ComboBox1.Text & ",Pagamento=" & ComboBox4.Text & ",ST=" & TextBox15.Text & ",SIN=" & TextBox16.Text & ",SIM=" & TextBox17.Text & ") WHERE ID=" & ID & ""
+        stringasql = "UPDATE DDT SET Numero=" & ComboBox7.Text & ",Giorno=" & GIORNO & ",Mese=" & ComboBox9.Text & ",Anno=" & ComboBox1.Text & ",Pagamento='" & ComboBox4.Text & "',ST='" & TextBox15.Text & "',SIN='" & TextBox16.Text & "',SIM='" & TextBox17.Text & "' WHERE ID=" & ID & ""
 
         objCommand = New OleDbCommand(stringasql, objConnection)
         objdataadapter1 = objCommand.ExecuteScalar()
@@ -89,7 +90,7 @@ Partial Public Class VisualDDT
 
         myreader2.Close()
 
-        stringasql = "UPDATE IntestazioneDDT SET (Nome='" & NOMEB & "',Via=" & VIAB & ",N=" & NB & ",CAP=" & CAPB & ",Citta=" & CITTAB & ",Stato=" & STATOB & ",Piva=" & PIVAB & ",CF=" & CFB & ",Reg=" & REGIMEB & ",Logo=" & LOGOB & ") WHERE Fattura=" & ID & ""
+        stringasql = "UPDATE IntestazioneDDT SET Nome='" & NOMEB & "',Via='" & VIAB & "',N='" & NB & "',CAP='" & CAPB & "',Citta='" & CITTAB & "',Stato='" & STATOB & "',Piva='" & PIVAB & "',CF='" & CFB & "',Reg='" & REGIMEB & "',Logo='" & LOGOB & "' WHERE Fattura=" & ID & ""
 
         objcommand3 = New OleDbCommand(stringasql, objConnection)
         objdataadapter2 = objcommand3.ExecuteScalar()
@@ -131,7 +132,7 @@ Partial Public Class VisualDDT
                 Intestazione = "CN"
             End If
 
-            stringasql = "UPDATE ClienteDDT SET (Nome=" & NOMEB & ",Via=" & VIAB & ",N=" & NB & ",CAP=" & CAPB & ",Città=" & CITTAB & ",Piva=" & PIVAB & ",CF=" & CFB & ",Stato=" & STATOB & ",Prov=" & Provincia & ",Intestazione=" & Intestazione & ")  WHERE Fattura=" & ID & ""
+            stringasql = "UPDATE ClienteDDT SET Nome='" & NOMEB & "',Via='" & VIAB & "',N='" & NB & "',CAP='" & CAPB & "',Città='" & CITTAB & "',Piva='" & PIVAB & "',CF='" & CFB & "',Stato='" & STATOB & "',Prov='" & Provincia & "',Intestazione='" & Intestazione & "'  WHERE Fattura=" & ID & ""
 
             objcommand4 = New OleDbCommand(stringasql, objConnection)
             objdataadapter3 = objcommand4.ExecuteScalar()
@@ -159,10 +160,7 @@ Partial Public Class VisualDDT
                 Intestazione = "CN"
             End If
 
-            stringasql = "UPDATE ClienteDDT SET (Nome=" & ComboBox1.Text & ",Via=" & TextBox8.Text & ",N=" & TextBox3.Text & ",CAP=" & TextBox4.Text & ",Città=" & TextBox5.Text & ",Piva=" & TextBox7.Text & ",CF=" & TextBox9.Text & ",Stato=" & TextBox18.Text & ",Prov=" & TextBox22.Text & ",Intestazione=" & Intestazione & ") WHERE Fattura=" & ID & ""
-
-            objcommand4 = New OleDbCommand(stringasql, objConnection)
-            objdataadapter3 = objcommand4.ExecuteScalar()
+            stringasql = "UPDATE ClienteDDT SET Nome='" & ComboBox1.Text & "',Via='" & TextBox8.Text & "',N='" & TextBox3.Text & "',CAP='" & TextBox4.Text & "',Città='" & TextBox5.Text & "',Piva='" & TextBox7.Text & "',CF='" & TextBox9.Text & "',Stato='" & TextBox18.Text & "',Prov='" & TextBox22.Text & "',Intestazione='" & Intestazione & "' WHERE Fattura=" & ID & ""
 
             ComboBox1.Text = ComboBox1.Text.Replace("''", "'")
             TextBox8.Text = TextBox8.Text.Replace("''", "'")
@@ -177,12 +175,16 @@ Partial Public Class VisualDDT
             TextBox21.Text = TextBox21.Text.Replace("''", "'")
             TextBox22.Text = TextBox22.Text.Replace("''", "'")
             TextBox18.Text = TextBox18.Text.Replace("''", "'")
+
+            objcommand4 = New OleDbCommand(stringasql, objConnection)
+            objdataadapter3 = objcommand4.ExecuteScalar()
         End If
 
 
         stringasql = "DELETE FROM ContenutoDDT WHERE Fattura=" & ID & ""
 
-        objcommand5 = New OleDbCommand(stringasql, objConnection)
+        trans = objConnection.BeginTransaction()
+        objcommand5 = New OleDbCommand(stringasql, objConnection, trans)
         objdataadapter4 = objcommand5.ExecuteScalar()
 
         For x = 0 To (DataGridView1.RowCount - 1)
@@ -211,12 +213,15 @@ Partial Public Class VisualDDT
             End If
 
             IVAA = IVAA.Replace("'", "''")
+            DESCRIZIONE = Replace(DESCRIZIONE, "'", "''")
+            Sconto = Replace(Sconto, "'", "''")
 
             stringasql = "INSERT INTO ContenutoDDT (Fattura,Descrizione,Un,Quantità,PrezzoUni,AliquotaIVA,Sconto) VALUES (" & ID & ",'" & UNITA & "','" & IVAA & "','" & PREZZOUNI & "','" & DESCRIZIONE & "','" & IVA & "','" & Sconto & "')"
 
-            objcommand6 = New OleDbCommand(stringasql, objConnection)
+            objcommand6 = New OleDbCommand(stringasql, objConnection, trans)
             objdataadapter5 = objcommand6.ExecuteScalar()
         Next
+        trans.Commit()
 
         If objConnection.State = ConnectionState.Closed Then objConnection.Open()
 
@@ -237,6 +242,9 @@ Partial Public Class VisualDDT
 
 errore:
         If Err.Number <> 0 Then
+            If trans IsNot Nothing AndAlso trans.Connection IsNot Nothing Then trans.Rollback()
+            If myreader1 IsNot Nothing AndAlso Not myreader1.IsClosed Then myreader1.Close()
+            If myreader2 IsNot Nothing AndAlso Not myreader2.IsClosed Then myreader2.Close()
             If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbNewLine & "Contattare il Fornitore del Software per segnalare l'errore.")
             File.AppendAllText(Application.StartupPath & "\Error.log", (Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbNewLine))
@@ -332,6 +340,8 @@ errore:
 
 errore:
         If Err.Number <> 0 Then
+            If myreader IsNot Nothing AndAlso Not myreader.IsClosed Then myreader.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbNewLine & "Contattare il Fornitore del Software per segnalare l'errore.")
             File.AppendAllText(Application.StartupPath & "\Error.log", (Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbNewLine))
         Else
