@@ -1,5 +1,6 @@
 Imports System.Data.OleDb
 Imports System.Globalization
+Imports System.Security
 
 Partial Public Class VisualFattura
     Inherits System.Windows.Forms.Form
@@ -105,7 +106,7 @@ Partial Public Class VisualFattura
 
         prova &= Space & Space & Space & Space & "<Anagrafica>" & vbCrLf
 
-        prova &= Space & Space & Space & Space & Space & "<Denominazione>" & TextBox19.Text & " " & TextBox21.Text & "</Denominazione>" & vbCrLf
+        prova &= Space & Space & Space & Space & Space & "<Denominazione>" & SecurityElement.Escape(TextBox19.Text & " " & TextBox21.Text) & "</Denominazione>" & vbCrLf
 
         prova &= Space & Space & Space & Space & "</Anagrafica>" & vbCrLf
 
@@ -113,14 +114,14 @@ Partial Public Class VisualFattura
 
         prova &= Space & Space & Space & "<Sede>" & vbCrLf
 
-        prova &= Space & Space & Space & Space & "<Indirizzo>" & TextBox4.Text & "</Indirizzo>" & vbCrLf 'NORMATIVAFATTURE
+        prova &= Space & Space & Space & Space & "<Indirizzo>" & SecurityElement.Escape(TextBox4.Text) & "</Indirizzo>" & vbCrLf 'NORMATIVAFATTURE
         ' NumeroCivico is left out when the street number is empty.
         If TextBox5.Text <> "" Then
-            prova &= Space & Space & Space & Space & "<NumeroCivico>" & TextBox5.Text & "</NumeroCivico>" & vbCrLf 'NORMATIVAFATTURE
+            prova &= Space & Space & Space & Space & "<NumeroCivico>" & SecurityElement.Escape(TextBox5.Text) & "</NumeroCivico>" & vbCrLf 'NORMATIVAFATTURE
         End If
-        prova &= Space & Space & Space & Space & "<CAP>" & TextBox7.Text & "</CAP>" & vbCrLf 'NORMATIVAFATTURE
-        prova &= Space & Space & Space & Space & "<Comune>" & TextBox3.Text & "</Comune>" & vbCrLf 'NORMATIVAFATTURE
-        prova &= Space & Space & Space & Space & "<Provincia>" & TextBox22.Text.Replace("(", "").Replace(")", "") & "</Provincia>" & vbCrLf 'NORMATIVAFATTURE
+        prova &= Space & Space & Space & Space & "<CAP>" & SecurityElement.Escape(TextBox7.Text) & "</CAP>" & vbCrLf 'NORMATIVAFATTURE
+        prova &= Space & Space & Space & Space & "<Comune>" & SecurityElement.Escape(TextBox3.Text) & "</Comune>" & vbCrLf 'NORMATIVAFATTURE
+        prova &= Space & Space & Space & Space & "<Provincia>" & SecurityElement.Escape(TextBox22.Text.Replace("(", "").Replace(")", "")) & "</Provincia>" & vbCrLf 'NORMATIVAFATTURE
         prova &= Space & Space & Space & Space & "<Nazione>IT</Nazione>" & vbCrLf 'NORMATIVAFATTURE
         prova &= Space & Space & Space & "</Sede>" & vbCrLf
 
@@ -177,7 +178,7 @@ Partial Public Class VisualFattura
             ' infinite or NaN price.
             Dim PrezzoP = (((CDbl(DataGridView1.Item(5, i).Value.ToString.Replace(".", ",")) * 1) / (CDbl(DataGridView1.Item(1, i).Value.ToString.Replace(".", ",")) * 1)) * 1) 'PREZZO UNITARIO 
             prova &= Space & Space & Space & Space & "<PrezzoUnitario>" & ControlloDecimali(PrezzoP.ToString).Replace(",", ".") & "</PrezzoUnitario>" & vbCrLf  'NORMATIVAFATTURE
-            Dim PrezzoTotale = CDbl(DataGridView1.Item(5, i).Value)
+            Dim PrezzoTotale = Double.Parse(DataGridView1.Item(5, i).Value.ToString.Replace(",", "."), CultureInfo.InvariantCulture)
             prova &= Space & Space & Space & Space & "<PrezzoTotale>" & ControlloDecimali(PrezzoTotale.ToString).Replace(",", ".") & "</PrezzoTotale>" & vbCrLf 'NORMATIVAFATTURE
             prova &= Space & Space & Space & Space & "<AliquotaIVA>" & ControlloDecimali(DataGridView1.Item(6, i).Value).Replace(",", ".") & "</AliquotaIVA>" & vbCrLf 'NORMATIVAFATTURE
 
@@ -206,6 +207,7 @@ Partial Public Class VisualFattura
         'DESTRO - DATI DEGLI IMPONIBILI E DELLE IMPOSTE PER OGNI ALIQUOTA IVA------------DATIRIEPILOGO-------------
 
         If DataGridView1.RowCount > 0 Then
+            Try
 
             If cnx.State = ConnectionState.Closed Then
                 cnx.Open()
@@ -224,11 +226,11 @@ Partial Public Class VisualFattura
             DA10 = CMD10.ExecuteScalar
 
             For i = 0 To DataGridView1.RowCount - 1
-                Dim x1 = CDbl(DataGridView1.Item(5, i).Value)
-                ' Every row is stored with ID_Fattura 1, an empty Natura and RifNormativa, zero
-                ' accessory costs and rounding, and strPassa as EsigibilitaIVA.
+                Dim x1 = Double.Parse(DataGridView1.Item(5, i).Value.ToString.Replace(",", "."), CultureInfo.InvariantCulture)
+                ' Every row is stored with ID_Fattura 1, the Natura from column 10, an empty
+                ' RifNormativa, zero accessory costs and rounding, and strPassa as EsigibilitaIVA.
                 nsp = "INSERT INTO DatiRiepilogoLinee (ID_Riga,ID_Fattura,NumLinea,IVA,Natura,SpeseAccessorie,Arrotondamento,Imponibile,Imposta,EsigibilitaIVA,RifNormativa) VALUES "   ' INSERIAMO RIGHE IN ORDINE AL CONTENUTO DEL DATAGRIDVIEW
-                nsp &= "(?,1,?,?,'',0,0,?,?,?,'')"
+                nsp &= "(?,1,?,?,?,0,0,?,?,?,'')"
                 CMD11 = New OleDb.OleDbCommand(nsp, cnx)
                 ' OleDb binds parameters by position, not by name, so these AddWithValue calls
                 ' must stay in the same order as the ? marks in the INSERT text.
@@ -237,6 +239,7 @@ Partial Public Class VisualFattura
                 ' The rate is parsed with the invariant culture, so the cell must use a dot as the
                 ' decimal separator.
                 CMD11.Parameters.AddWithValue("@IVA", Double.Parse(DataGridView1.Item(6, i).Value.ToString, CultureInfo.InvariantCulture))
+                CMD11.Parameters.AddWithValue("@Natura", Convert.ToString(DataGridView1.Item(10, i).Value))
                 CMD11.Parameters.AddWithValue("@Imponibile", Double.Parse(ControlloDecimali(x1).Replace(",", "."), CultureInfo.InvariantCulture))
                 ' Tax per line is column 8 / 100 * rate, e.g. 200 at 22 gives 44.
                 CMD11.Parameters.AddWithValue("@Imposta", Double.Parse(ControlloDecimali((DataGridView1.Item(8, i).Value / 100) * DataGridView1.Item(6, i).Value).Replace(",", "."), CultureInfo.InvariantCulture))
@@ -401,10 +404,12 @@ Partial Public Class VisualFattura
 
             End If
 
+            Finally
             ' The connection is closed only inside the branch that opened it.
             If cnx.State = ConnectionState.Open Then
                 cnx.Close()
             End If
+            End Try
 
         End If
 
