@@ -72,7 +72,7 @@ Partial Public Class VisualFattura
         On Error GoTo errHandler
         ComboBox2.Items.Clear()
         ' The connection is opened only if it is closed, and it is closed again at the end. An
-        ' error skips the close and leaves it open for the next call.
+        ' error closes it in the handler below.
         If objConnection.State = ConnectionState.Closed Then objConnection.Open()
         Dim cmdPeriodo As OleDbCommand
         Dim dtrPeriodo As OleDbDataReader
@@ -103,6 +103,8 @@ Partial Public Class VisualFattura
 ' entry appear only after an error.
 errHandler:
         If (Err.Number) Then
+            If Not dtrPeriodo Is Nothing AndAlso Not dtrPeriodo.IsClosed Then dtrPeriodo.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " + Me.Name.ToString & "" & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim sFileName As String = Application.StartupPath & "\Error.log"
             File.AppendAllText(sFileName, Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Erl() & " in Form " + Me.Name.ToString & " - Descrizione Tecnica: " + Err.Description & vbCrLf)
@@ -138,6 +140,8 @@ errHandler:
 
 errHandler:
         If (Err.Number) Then
+            If Not dtrPeriodo Is Nothing AndAlso Not dtrPeriodo.IsClosed Then dtrPeriodo.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " + Me.Name.ToString & "" & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim sFileName As String = Application.StartupPath & "\Error.log"
             File.AppendAllText(sFileName, Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Erl() & " in Form " + Me.Name.ToString & " - Descrizione Tecnica: " + Err.Description & vbCrLf)
@@ -307,7 +311,10 @@ errHandler:
         Else
             Button6.Enabled = False
         End If
+        Dim righe As Integer = DataGridView1.Rows.Count
         inserisciriga()
+        ' A row that inserisciriga removed again adds nothing.
+        If DataGridView1.Rows.Count = righe Then Exit Sub
         aggiornatotali()
     End Sub
     ''' <summary>
