@@ -206,7 +206,7 @@ ErrorHandler:
         End If
 
         Dim command As OleDbCommand
-        Dim dbR As OleDbDataReader
+        Dim dbR As OleDbDataReader = Nothing
         Dim strSQL As String
 
         clientetmp = ComboBox5.Text
@@ -218,7 +218,7 @@ ErrorHandler:
         command.Parameters.AddWithValue("@CodInterno", clientetmp)
         dbR = command.ExecuteReader()
         ' The result of Read is not checked. An unknown code makes the Item access fail, and the
-        ' handler then runs with the connection still open.
+        ' handler then closes the reader and the connection.
         dbR.Read()
         ' Indexes 1 and 5 depend on the column order of Materiale, since the query uses SELECT *.
         TextBox11.Text = dbR.Item(1).ToString 'descrizione articolo
@@ -232,6 +232,8 @@ ErrorHandler:
         ' Mostra gli errori
 ErrorHandler:
         If Err.Number <> 0 Then
+            If dbR IsNot Nothing AndAlso Not dbR.IsClosed Then dbR.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             Dim scrivolog As String
             MsgBox("Unexpected error" & Err.Number.ToString + " in Form " + Me.Name.ToString & vbCrLf + "Contattare il Fornitore del Software per segnalare l'errore.")
             scrivolog = Application.StartupPath + "\Error.log"
