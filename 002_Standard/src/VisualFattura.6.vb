@@ -37,10 +37,10 @@ Partial Public Class VisualFattura
     ''' </summary>
     Private Sub RiempicomboIVA(ByVal IDF As Integer)
         If objConnection.State = ConnectionState.Closed Then objConnection.Open()
+        Dim rs As OleDbDataReader = Nothing
         Try
             Dim strsql As String
             Dim StrCommand As OleDbCommand
-            Dim rs As OleDbDataReader
             strsql = "SELECT iva1,iva2,iva3,iva4 FROM IvaFatture WHERE IDfattura=" & IDF & ""
             StrCommand = New OleDbCommand(strsql, objConnection)
             rs = StrCommand.ExecuteReader()
@@ -55,6 +55,7 @@ Partial Public Class VisualFattura
             rs.Close()
 
         Catch ex As Exception
+            If rs IsNot Nothing AndAlso Not rs.IsClosed Then rs.Close()
             DataGridView2.Rows(0).Cells(1).Value = FIVA1 & "%"
             DataGridView2.Rows(1).Cells(1).Value = FIVA2 & "%"
             DataGridView2.Rows(2).Cells(1).Value = FIVA3 & "%"
@@ -232,6 +233,8 @@ Partial Public Class VisualFattura
 ' This is also reached on success, when Err.Number is 0 and nothing is shown or logged.
 Err_:
         If Err.Number <> 0 Then
+            ' Closing the connection also closes any reader still open on it.
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
 
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
 
@@ -389,6 +392,7 @@ Err_:
         If objConnection.State = ConnectionState.Open Then objConnection.Close()
 Err_:
         If Err.Number <> 0 Then
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
 
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
 
