@@ -104,6 +104,8 @@ Partial Public Class zVisualFattura
         Exit Sub
 dSaida:
         If Err.Number <> 0 Then
+            ' Closing the connection also closes the reader an error left open on it.
+            If objConnection.State <> ConnectionState.Closed Then objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             ' Appends one line per error to Error.log in the startup folder. The date is written
             ' as day/month/year with hour and minute, with no zero padding.
@@ -163,6 +165,8 @@ dSaida:
         Exit Sub
 dSaida:
         If Err.Number <> 0 Then
+            ' Closing the connection also closes the reader an error left open on it.
+            If objConnection.State <> ConnectionState.Closed Then objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             File.AppendAllText(Application.StartupPath & "\Error.log", Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
         Else
@@ -359,8 +363,10 @@ dSaida:
         End If
 
         ' Order matters here: the line must be in DataGridView1 before aggiornatotali reads its
-        ' last row.
+        ' last row, and a row that inserisciriga removed again adds nothing.
+        Dim righe As Integer = DataGridView1.Rows.Count
         inserisciriga()
+        If DataGridView1.Rows.Count = righe Then Exit Sub
 
         aggiornatotali()
     End Sub
