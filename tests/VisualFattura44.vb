@@ -76,8 +76,8 @@ Public Class VisualFattura44
         Assert.AreEqual(1, TestoPdf(pdf(0)).Split(ChrW(12)).Length - 1, "pages")
     End Sub
 
-    Private Function Apri(ByVal principale As Form, ByVal messaggi As List(Of String), ByVal fattura As String) As Form
-        Dim form As Form = Fatture.ApriLavoro(principale, True, messaggi, Fatture.DatiSocietari & Fatture.DueClienti & Fatture.Tabelle & fattura, "ToolStripMenuItem15", "VisualFattura")
+    Friend Shared Function Apri(ByVal principale As Form, ByVal messaggi As List(Of String), ByVal fattura As String, Optional ByVal remota As Boolean = True) As Form
+        Dim form As Form = Fatture.ApriLavoro(principale, remota, messaggi, Fatture.DatiSocietari & Fatture.DueClienti & Fatture.Tabelle & fattura, "ToolStripMenuItem15", "VisualFattura")
         Dim lista As DataGridView = Casella(form, "DataGridView4")
         lista.CurrentCell = lista.Rows(0).Cells(0)
         Fatture.Invoca(lista, "OnMouseClick", New MouseEventArgs(MouseButtons.Left, 1, 10, 30, 0))
