@@ -288,13 +288,14 @@ On Error GoTo Error_riempiGRIGLIAfatture
                 sql = "SELECT * FROM ClienteFatturaR WHERE Fattura = " & risultaricordosqlapertefatture(0) & ""
                 sqlrifcliente = New MySql.Data.MySqlClient.MySqlCommand(sql, objConnection)
                 risultaricordosqlrifcliente = sqlrifcliente.ExecuteReader
-                risultaricordosqlrifcliente.Read()
-                ' The customer cell shows column 1 when column 12 is "R" or when columns 2 and 3
-                ' are both empty. Otherwise it joins columns 2 and 3 with a space.
-                If risultaricordosqlrifcliente(12) = "R" Or (risultaricordosqlrifcliente(2).ToString = "" And risultaricordosqlrifcliente(3).ToString = "") Then
-                    DataGridView4.Rows.Item(I).Cells(5).Value = risultaricordosqlrifcliente(1).ToString
-                Else
-                    DataGridView4.Rows.Item(I).Cells(5).Value = risultaricordosqlrifcliente(2).ToString & " " & risultaricordosqlrifcliente(3).ToString
+                If risultaricordosqlrifcliente.Read() Then
+                    ' The customer cell shows column 1 when column 12 is "R" or when columns 2 and
+                    ' 3 are both empty. Otherwise it joins columns 2 and 3 with a space.
+                    If risultaricordosqlrifcliente(12).ToString = "R" Or (risultaricordosqlrifcliente(2).ToString = "" And risultaricordosqlrifcliente(3).ToString = "") Then
+                        DataGridView4.Rows.Item(I).Cells(5).Value = risultaricordosqlrifcliente(1).ToString
+                    Else
+                        DataGridView4.Rows.Item(I).Cells(5).Value = risultaricordosqlrifcliente(2).ToString & " " & risultaricordosqlrifcliente(3).ToString
+                    End If
                 End If
                 risultaricordosqlrifcliente.Close()
             Next
