@@ -299,8 +299,11 @@ ErrorHandler:
             Button6.Enabled = False
         End If
         ' Order matters here: aggiornatotali reads the last row of DataGridView1, which only
-        ' exists once inserisciriga has added it.
+        ' exists once inserisciriga has added it, and a row that inserisciriga removed again adds
+        ' nothing.
+        Dim righe As Integer = DataGridView1.Rows.Count
         Call inserisciriga()
+        If DataGridView1.Rows.Count = righe Then Exit Sub
         Call aggiornatotali()
     End Sub
     Private Sub aggiornatotali()

@@ -15,8 +15,9 @@ Partial Public Class VisualFatturaR
         On Error GoTo ERR
 
         ' The new row is added first, and every write below targets the last row. If a later step
-        ' fails, this row stays in the grid partly filled.
-        Me.DataGridView1.Rows.Add(1)
+        ' fails, this row is removed again.
+        Dim nuovaRiga As Integer = -1
+        nuovaRiga = Me.DataGridView1.Rows.Add(1)
         Dim appoggio
         'inserisce la prima riga
         If UBound(Split(TextBox12.Text, ",")) = 1 Then
@@ -60,6 +61,7 @@ Partial Public Class VisualFatturaR
         Me.DataGridView1.Rows.Item(Me.DataGridView1.Rows.Count - 1).Cells(8).Value = imponibile + imponibile * Me.DataGridView1.Rows.Item(Me.DataGridView1.Rows.Count - 1).Cells(6).Value / 100
         Exit Sub
 ERR:
+        If nuovaRiga >= 0 And nuovaRiga < Me.DataGridView1.Rows.Count Then Me.DataGridView1.Rows.RemoveAt(nuovaRiga)
         If Err.Number <> 0 Then
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbNewLine & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim filename As String = Application.StartupPath & "\Error.log"
