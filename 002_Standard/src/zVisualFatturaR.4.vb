@@ -336,8 +336,10 @@ ErrorHandler:
             Button6.Enabled = False
         End If
         ' The line must be inserted before the totals are updated, because aggiornatotali reads
-        ' the last row of DataGridView1 as the line just added.
+        ' the last row of DataGridView1 as the line just added; a line that failed is not there.
+        Dim righe As Integer = DataGridView1.Rows.Count
         inserisciriga()
+        If DataGridView1.Rows.Count = righe Then Exit Sub
         aggiornatotali()
 
     End Sub

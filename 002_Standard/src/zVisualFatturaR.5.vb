@@ -15,7 +15,8 @@ Partial Public Class zVisualFatturaR
 
         On Error GoTo Errore
 
-        DataGridView1.Rows.Add(1)
+        Dim nuovaRiga As Integer = -1
+        nuovaRiga = DataGridView1.Rows.Add(1)
         Dim virgola
         ' Exactly one comma means the price already has decimals; otherwise ",00" is appended, so
         ' "12" is stored as "12,00".
@@ -57,9 +58,10 @@ Partial Public Class zVisualFatturaR
         DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(8).Value = elemento1 + elemento1 * (DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(6).Value / 100)
 
 ' Success also falls through to this label; Err.Number is 0 then and the sub exits. An error after
-' Rows.Add leaves the new, partly filled row in the grid.
+' Rows.Add removes the new, partly filled row from the grid.
 Errore:
         If Err.Number Then
+            If nuovaRiga >= 0 And nuovaRiga < DataGridView1.Rows.Count Then DataGridView1.Rows.RemoveAt(nuovaRiga)
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbNewLine & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim appPath As String = Application.StartupPath + "\Error.log"
             ' Err.Erl is 0 unless the failing statement carries a VB line number.
