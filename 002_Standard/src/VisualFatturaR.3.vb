@@ -38,9 +38,9 @@ Partial Public Class VisualFatturaR
         ' The background image is drawn first so all text is printed over it.
         e.Graphics.DrawImage(ArcImg.PictureBox1.Image, 0, 0, 800, 1200)
 
-        ' From here on, an error jumps to error1. The remaining drawing, the HasMorePages update
-        ' and the connection close are then not run, and since HasMorePages is False by default,
-        ' printing stops after this page.
+        ' From here on, an error jumps to error1. The remaining drawing and the HasMorePages update
+        ' are then not run, and since HasMorePages is False by default, printing stops after this
+        ' page.
         On Error GoTo error1
 
         Dim Stringa As String
