@@ -5,8 +5,8 @@ Imports NUnit.Framework
 <TestFixture>
 Public Class FatturaR46
 
-    ' Invoice 1 of 2025 has its supplier, invoice 1 of 2024 has none: the list of 2024 fails with one
-    ' message, and the list of 2025 picked again shows its invoice and Lenti Srl, with no further error.
+    ' Invoice 1 of 2025 has its supplier, invoice 1 of 2024 has none: the list of 2024 shows it with no
+    ' error, and the list of 2025 picked again shows its invoice and Lenti Srl.
     <Test>
     Public Sub zVisualFatturaRElencaUnAnnoDopoUnaFatturaSenzaFornitore()
         Dim messaggi As New List(Of String)
@@ -17,9 +17,9 @@ Public Class FatturaR46
             Dim lista As DataGridView = Casella(form, "DataGridView4")
             Assert.AreEqual(1, lista.RowCount)
             Fatture.Scegli(form, "ComboBox10", "2024")
-            Assert.AreEqual(1, messaggi.Count, String.Join(" / ", messaggi))
+            Assert.AreEqual(0, messaggi.Count, String.Join(" / ", messaggi))
             Fatture.Scegli(form, "ComboBox10", "2025")
-            Assert.AreEqual(1, messaggi.Count, String.Join(" / ", messaggi))
+            Assert.AreEqual(0, messaggi.Count, String.Join(" / ", messaggi))
             Assert.AreEqual(1, lista.RowCount)
             Assert.AreEqual("2025|3|10|77", String.Join("|", lista.Rows(0).Cells.Cast(Of DataGridViewCell).Take(4).Select(Function(c) c.Value.ToString().Trim())))
             StringAssert.Contains("Lenti Srl", lista.Rows(0).Cells(5).Value.ToString())
