@@ -391,8 +391,8 @@ Partial Public Class SistemaTSGestione
     Private Sub UnZipSystem(ByVal FileXML As String)
         Dim zipPath As String = FileXML
         Dim extractPath As String = Application.StartupPath & "\SistemaTS\"
-        ' ExtractToDirectory throws when an entry's file already exists. sProtocollo must name the
-        ' extracted .cvs entry before this call.
+        ' ExtractToDirectory throws when an entry's file already exists: the caller deletes the
+        ' protocol's earlier .csv before this call.
         If IO.File.Exists(Application.StartupPath & "\SistemaTS\" & sProtocollo & ".cvs") Then
             IO.File.Delete(Application.StartupPath & "\SistemaTS\" & sProtocollo & ".cvs")
         End If

@@ -264,6 +264,9 @@ Partial Public Class SistemaTSGestione
                 ' Close file
                 OutputFile1.Close()
 
+                If IO.File.Exists(Application.StartupPath & "\SistemaTS\" & nroProtocollo & ".csv") Then
+                    IO.File.Delete(Application.StartupPath & "\SistemaTS\" & nroProtocollo & ".csv")
+                End If
                 UnZipSystem(Application.StartupPath & "\SistemaTS\Errore-730MEF-prot." & nroProtocollo & ".zip")
 
                 '------------------------------------------------------------------------------------
