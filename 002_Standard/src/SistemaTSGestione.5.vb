@@ -248,10 +248,6 @@ Partial Public Class SistemaTSGestione
         Dim objectOutput As Standard.WsRicevutaPdf730.datiOutput = New Standard.WsRicevutaPdf730.datiOutput
         objectInput = New Standard.WsRicevutaPdf730.datiInput
 
-        ' "CRITTA" il PINCODE  passaggio obbligatorio prima di poter utilizzare il WS
-        ' utilizzando il certificato fornito dall'Agenzia delle Entrate
-        objectInput.pinCode = CifraPinCode(PinCodeP)
-
         objectInput.protocollo = TextBox28.Text
 
         ' qui potete caricare TUTTI i certificati CRL che vi fornisce il vostro referente Sanitel
@@ -261,6 +257,9 @@ Partial Public Class SistemaTSGestione
         System.Net.ServicePointManager.ServerCertificateValidationCallback = New System.Net.Security.RemoteCertificateValidationCallback(AddressOf ValidaCertificato)
 
         Try
+            ' "CRITTA" il PINCODE  passaggio obbligatorio prima di poter utilizzare il WS
+            ' utilizzando il certificato fornito dall'Agenzia delle Entrate
+            objectInput.pinCode = CifraPinCode(PinCodeP)
             ' chiamata per l'invio della richiesta all'area di test sanitel
             objectOutput = objectWsRicevutaPdf730.RicevutaPdf(objectInput)
 
