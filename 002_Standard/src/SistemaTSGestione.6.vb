@@ -570,18 +570,14 @@ Partial Public Class SistemaTSGestione
         Dim outputPdf As New WsRicevutaPdf730.datiOutput
         Dim inputPdf As New WsRicevutaPdf730.datiInput
 
-        inputPdf.pinCode = CifraPinCode(PinCodeP)
-        inputPdf.protocollo = ProtocolloM
-
-
         System.Net.ServicePointManager.ServerCertificateValidationCallback = AddressOf ValidateServerCertificate
         Try
+            inputPdf.pinCode = CifraPinCode(PinCodeP)
+            inputPdf.protocollo = ProtocolloM
             outputPdf = clientPdf.RicevutaPdf(inputPdf)
             If outputPdf.esitoChiamata = 0 Then
                 'salva base64 in pdf
                 If Not File.Exists(Cartella & "\" & "Esito_" & ProtocolloM & ".pdf") Then
-                    PDFpronti = PDFpronti + 1
-
                     Dim bytePDF As Byte() = outputPdf.esitiPositivi.dettagliEsito.pdf
                     Dim fileStreamPDF As New FileStream(Cartella & "\" & "Esito_" & ProtocolloM & ".pdf", FileMode.Create)
                     Try
@@ -589,6 +585,7 @@ Partial Public Class SistemaTSGestione
                     Finally
                         fileStreamPDF.Close()
                     End Try
+                    PDFpronti = PDFpronti + 1
 
                     Exit Sub
 
