@@ -301,11 +301,8 @@ errhand:
 
     Private Sub ComboBox2_SelectedIndexChanged(sender As Object, e As System.EventArgs) Handles ComboBox2.SelectedIndexChanged
         On Error Resume Next
-        ' Here TextBox14 is compared with the unit price alone, not price times quantity as in the
-        ' text handlers. With quantity 4 and price 2,50, a value of 10 enables Button5 from the
-        ' text handlers but not from this one.
         Dim numero As Double = TextBox14.Text
-        Dim totale As Double = TextBox12.Text
+        Dim totale As Double = TextBox12.Text * 1 * TextBox10.Text
 
         If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And numero <= totale Then
             Button5.Enabled = True
@@ -317,7 +314,7 @@ errhand:
     Private Sub ComboBox3_SelectedIndexChanged(sender As Object, e As System.EventArgs) Handles ComboBox3.SelectedIndexChanged
         On Error Resume Next
         Dim numero As Double = TextBox14.Text
-        Dim totale As Double = TextBox12.Text
+        Dim totale As Double = TextBox12.Text * 1 * TextBox10.Text
 
         If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And numero <= totale Then
             Button5.Enabled = True
