@@ -72,7 +72,7 @@ Public Class zLavorazioniOrdinazioni
                 DataGridView4.Rows(r1).Cells(4).Value = reader2(6).ToString & reader2(7).ToString & reader2(8).ToString & reader2(9).ToString
 
                 ' "S" in ordinal 11 shows the row in green. Any other value shows it in red.
-                If reader2(11) = "S" Then
+                If reader2(11).ToString = "S" Then
                     For r2 = 0 To 4
                         DataGridView4(r2, r1).Style.ForeColor = Color.Green
                     Next
