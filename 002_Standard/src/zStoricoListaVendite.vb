@@ -58,6 +58,7 @@ Public Class zStoricoListaVendite
         e.HasMorePages = NumPagParziale < NumPagine
         NumPagParziale = If(e.HasMorePages, NumPagParziale + 1, 1)
         If Not e.HasMorePages Then ENDC = 0
+        myFont.Dispose()
     End Sub
 
     Private Sub Button4_Click(sender As System.Object, e As System.EventArgs) Handles Button4.Click
