@@ -174,33 +174,40 @@ Partial Public Class zTessereFidelity
         strSQL = "SELECT * FROM TessereFidelity WHERE CODICE=@codice"
         objCommand = New MySql.Data.MySqlClient.MySqlCommand(strSQL, objConnection)
         objCommand.Parameters.AddWithValue("@codice", TextBox1.Text)
-        objReader = objCommand.ExecuteReader
-        objReader.Read()
-        Dim cliente As Integer, DataEmissione As Date
-        cliente = objReader.Item(2)
-        DataEmissione = objReader.Item(3)
-        TextBox2.Text = objReader.Item(4)
-        TextBox3.Text = objReader.Item(5)
-        TextBox4.Text = objReader.Item(6)
-        TextBox5.Text = objReader.Item(7)
-        TextBox6.Text = objReader.Item(8)
-        TextBox7.Text = objReader.Item(9)
-        TextBox8.Text = objReader.Item(10)
-        TextBox10.Text = objReader.Item(11)
-        TextBox11.Text = objReader.Item(12)
-        TextBox12.Text = objReader.Item(13)
-        totali()
-        objReader.Close()
+        Dim objReader2 As MySql.Data.MySqlClient.MySqlDataReader = Nothing
+        Try
+            objReader = objCommand.ExecuteReader
+            objReader.Read()
+            Dim cliente As Integer, DataEmissione As Date
+            cliente = objReader.Item(2)
+            DataEmissione = objReader.Item(3)
+            ' A null point count shows as 0, the column's default.
+            TextBox2.Text = Val(objReader.Item(4).ToString)
+            TextBox3.Text = Val(objReader.Item(5).ToString)
+            TextBox4.Text = Val(objReader.Item(6).ToString)
+            TextBox5.Text = Val(objReader.Item(7).ToString)
+            TextBox6.Text = Val(objReader.Item(8).ToString)
+            TextBox7.Text = Val(objReader.Item(9).ToString)
+            TextBox8.Text = Val(objReader.Item(10).ToString)
+            TextBox10.Text = Val(objReader.Item(11).ToString)
+            TextBox11.Text = Val(objReader.Item(12).ToString)
+            TextBox12.Text = Val(objReader.Item(13).ToString)
+            totali()
+            objReader.Close()
 
-        strSQL = "SELECT Cognome,Nome FROM Anagrafica WHERE ID=@id"
-        Dim objCommand2 As New MySql.Data.MySqlClient.MySqlCommand(strSQL, objConnection)
-        objCommand2.Parameters.AddWithValue("@id", cliente)
-        Dim objReader2 As MySql.Data.MySqlClient.MySqlDataReader = objCommand2.ExecuteReader
-        objReader2.Read()
-        GroupBox1.Text = "Tessera di " & objReader2.Item(0).ToString & " " & objReader2.Item(1).ToString
-        Label23.Text = objReader2.Item(0).ToString & " " & objReader2.Item(1).ToString
-        objReader2.Close()
-        GroupBox1.Visible = True
-        If objConnection.State = ConnectionState.Open Then objConnection.Close()
+            strSQL = "SELECT Cognome,Nome FROM Anagrafica WHERE ID=@id"
+            Dim objCommand2 As New MySql.Data.MySqlClient.MySqlCommand(strSQL, objConnection)
+            objCommand2.Parameters.AddWithValue("@id", cliente)
+            objReader2 = objCommand2.ExecuteReader
+            objReader2.Read()
+            GroupBox1.Text = "Tessera di " & objReader2.Item(0).ToString & " " & objReader2.Item(1).ToString
+            Label23.Text = objReader2.Item(0).ToString & " " & objReader2.Item(1).ToString
+            objReader2.Close()
+            GroupBox1.Visible = True
+        Finally
+            If objReader IsNot Nothing AndAlso Not objReader.IsClosed Then objReader.Close()
+            If objReader2 IsNot Nothing AndAlso Not objReader2.IsClosed Then objReader2.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
+        End Try
     End Sub
 End Class
