@@ -130,8 +130,8 @@ Partial Public Class Vendita
         Dim n1 As Object = TextBox13.Text
         Dim n2 As Object = TextBox14.Text
 
-        If TextBox13.Text = "" Then n1 = "0"
-        If TextBox14.Text = "" Then n2 = "0"
+        If Not IsNumeric(TextBox13.Text) Then n1 = "0"
+        If Not IsNumeric(TextBox14.Text) Then n2 = "0"
 
         ' And binds tighter than Or, so the button is enabled in either of two cases. The first
         ' needs a quantity above 0 and no larger than TextBox14, an enabled and non-empty
@@ -152,11 +152,11 @@ Partial Public Class Vendita
         Dim n1 As Object = TextBox13.Text
         Dim n2 As Object = TextBox14.Text
 
-        If TextBox13.Text = "" Then n1 = "0"
-        If TextBox14.Text = "" Then n2 = "0"
+        If Not IsNumeric(TextBox13.Text) Then n1 = "0"
+        If Not IsNumeric(TextBox14.Text) Then n2 = "0"
 
-        ' An empty box counts as 0. So when TextBox14 is empty, any quantity above 0 sets
-        ' VenditaOK to 0 without showing Label15.
+        ' An empty or non-numeric box counts as 0. So when TextBox14 is empty, any quantity above
+        ' 0 sets VenditaOK to 0 without showing Label15.
         If Int(n1) > Int(n2) Then
             If TextBox14.Text <> "" Then Label15.Visible = True
             VenditaOK = 0
