@@ -1547,7 +1547,7 @@ ErroreImpiegato:
             sql = sql + "(NULL,@qt,@codbar,@descr,@nomelocale,'" & System.DateTime.Today.Year.ToString & "-" & System.DateTime.Today.Month.ToString & "-" & System.DateTime.Today.Day.ToString & "');"
 
             cmd4 = New MySqlCommand(sql, objConnection3)
-            cmd4.Parameters.AddWithValue("@qt", CStr(TextBox13.Text.Replace(",", ".") * 1))
+            cmd4.Parameters.AddWithValue("@qt", (TextBox13.Text * 1).ToString.Replace(",", "."))
             cmd4.Parameters.AddWithValue("@codbar", TextBox1.Text)
             cmd4.Parameters.AddWithValue("@descr", TextBox3.Text)
             cmd4.Parameters.AddWithValue("@nomelocale", NomeLocale)
