@@ -93,6 +93,9 @@ Partial Public Class VisualFatturaR
 ' exits.
 errLoad:
         If Err.Number <> 0 Then
+            If objConnection IsNot Nothing AndAlso objConnection.State <> ConnectionState.Closed Then
+                objConnection.Close()
+            End If
             Call MsgBox("Unexpected error" + Err.Number.ToString + " in Form " + Me.Name.ToString + ControlChars.CrLf + "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim nomeFileError As String
             nomeFileError = Application.StartupPath & "\Error.log"
@@ -230,6 +233,12 @@ errLoad:
         End If
 errConnessione:
         If Err.Number <> 0 Then
+            If objDataReaderT IsNot Nothing AndAlso Not objDataReaderT.IsClosed Then
+                objDataReaderT.Close()
+            End If
+            If objConnection IsNot Nothing AndAlso objConnection.State <> ConnectionState.Closed Then
+                objConnection.Close()
+            End If
             Call MsgBox("Unexpected error" + Err.Number.ToString + " in Form " + Me.Name.ToString + ControlChars.CrLf + "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim nomeFileError As String
             nomeFileError = Application.StartupPath & "\Error.log"
@@ -272,6 +281,7 @@ errConnessione:
         End If
 errconnessione:
         If Err.Number <> 0 Then
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             Call MsgBox("Unexpected error" + Err.Number.ToString + " in Form " + Me.Name.ToString + ControlChars.CrLf + "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim nomeFileError As String
             nomeFileError = Application.StartupPath & "\Error.log"
