@@ -190,7 +190,7 @@ ErrorHandler:
         Dim preparacommand As New OleDbCommand(selstr, objConnection)
         preparacommand.Parameters.AddWithValue("@CodInterno", sstr)
         'prepara il comando
-        Dim quelliche As OleDbDataReader
+        Dim quelliche As OleDbDataReader = Nothing
         quelliche = preparacommand.ExecuteReader()
         quelliche.Read()
         ' The description and price are read by column position, so they depend on the column
@@ -203,6 +203,12 @@ ErrorHandler:
         End If
 ErrorHandler:
         If Err.Number <> 0 Then
+            If quelliche IsNot Nothing AndAlso Not quelliche.IsClosed Then
+                quelliche.Close()
+            End If
+            If objConnection.State = ConnectionState.Open Then
+                objConnection.Close()
+            End If
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim PathErrLog As String = Application.StartupPath & "\Error.log"
             File.AppendAllText(PathErrLog, DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl() & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
