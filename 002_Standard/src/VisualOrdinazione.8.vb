@@ -58,6 +58,15 @@ Partial Public Class VisualOrdinazione
         End If
         Exit Sub
 error_:
+        If objCmdSelect_combo_VARS IsNot Nothing AndAlso Not objCmdSelect_combo_VARS.IsClosed Then
+            objCmdSelect_combo_VARS.Close()
+        End If
+        If objCmdSelect_CLIENTE_VARS IsNot Nothing AndAlso Not objCmdSelect_CLIENTE_VARS.IsClosed Then
+            objCmdSelect_CLIENTE_VARS.Close()
+        End If
+        If objConnection.State = ConnectionState.Open Then
+            objConnection.Close()
+        End If
         If Err.Number <> 0 Then
             MsgBox("Unexpected error" + Err.Number.ToString + " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             System.IO.File.AppendAllText(System.Windows.Forms.Application.StartupPath & "\Error.log", Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
@@ -133,7 +142,7 @@ error_:
                 objCmdSelectDatiFattura_VARS.Read()
                 ' The customer cell shows column 1 when column 12 is "R" or when columns 2 and 3
                 ' are both empty. Otherwise it shows columns 2 and 3 joined by a space.
-                If objCmdSelectDatiFattura_VARS.Item(12) = "R" Or (objCmdSelectDatiFattura_VARS.Item(2).ToString = "" And objCmdSelectDatiFattura_VARS.Item(3).ToString = "") Then
+                If objCmdSelectDatiFattura_VARS.Item(12).ToString = "R" Or (objCmdSelectDatiFattura_VARS.Item(2).ToString = "" And objCmdSelectDatiFattura_VARS.Item(3).ToString = "") Then
                     DataGridView4.Rows(con).Cells(5).Value = objCmdSelectDatiFattura_VARS.Item(1).ToString
                 Else
                     DataGridView4.Rows(con).Cells(5).Value = objCmdSelectDatiFattura_VARS.Item(2).ToString & " " & objCmdSelectDatiFattura_VARS.Item(3).ToString
@@ -152,6 +161,9 @@ error_:
         Exit Sub
 error_:
         If Err.Number <> 0 Then
+            If objConnection.State = ConnectionState.Open Then
+                objConnection.Close()
+            End If
             MsgBox("Unexpected error" + Err.Number.ToString + " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             System.IO.File.AppendAllText(System.Windows.Forms.Application.StartupPath & "\Error.log", Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
         End If
