@@ -265,6 +265,12 @@ gestioneerrore:
         End If
         Exit Sub
 gestioneerrore:
+        If reader IsNot Nothing AndAlso Not reader.IsClosed Then
+            reader.Close()
+        End If
+        If objConnection.State = ConnectionState.Open Then
+            objConnection.Close()
+        End If
         If Err.Number <> 0 Then
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim errore As String = Application.StartupPath & "\Error.log"
