@@ -54,7 +54,7 @@ Partial Public Class VisualPreventivo
             tasso = ",00"
         End If
         ' The discount goes through CDbl, so an empty or non-numeric discount raises an error and
-        ' jumps to the handler. The row added above then stays in the grid, partly filled.
+        ' jumps to the handler, which takes the row added above out of the grid again.
         DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value = 1 * CDbl(TextBox14.Text) & tasso
 
 
