@@ -63,6 +63,9 @@ Partial Public Class VisualRicevutaFiscale
         Exit Sub
 
 Errore:
+        If objReader IsNot Nothing AndAlso Not objReader.IsClosed Then objReader.Close()
+        If objReader1 IsNot Nothing AndAlso Not objReader1.IsClosed Then objReader1.Close()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
         ' The error is shown to the user and appended to Error.log in the program folder. The date
         ' is written day/month/year, and hour and minute have no zero padding.
         If Err.Number <> 0 Then
@@ -108,6 +111,9 @@ Errore:
         Exit Sub
 
 Errore:
+        If objReader IsNot Nothing AndAlso Not objReader.IsClosed Then objReader.Close()
+        If objReader1 IsNot Nothing AndAlso Not objReader1.IsClosed Then objReader1.Close()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
         If Err.Number <> 0 Then
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbNewLine & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim _lettore As System.IO.StreamWriter
