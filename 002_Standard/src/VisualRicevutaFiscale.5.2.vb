@@ -59,7 +59,7 @@ Partial Public Class VisualRicevutaFiscale
             cmdcont = New OleDb.OleDbCommand(strSQL, objConnection)
             cmdcont.Parameters.AddWithValue("?", ComboBox7.Text)
             cmdcont.Parameters.AddWithValue("?", ComboBox9.Text)
-            cmdcont.Parameters.AddWithValue("?", ComboBox9.Text)
+            cmdcont.Parameters.AddWithValue("?", ComboBox1.Text)
             cmdcont.Parameters.AddWithValue("?", ComboBox4.Text)
             cmdcont.Parameters.AddWithValue("?", TextBox15.Text)
             cmdcont.Parameters.AddWithValue("?", TextBox16.Text)
@@ -274,8 +274,11 @@ Partial Public Class VisualRicevutaFiscale
             End If
         Catch
             ' Inside the Catch, Err describes the caught exception. Its number and description go
-            ' to a message box and are appended to Error.log in the startup folder. The method
-            ' then returns without closing the connection or any open reader.
+            ' to a message box and are appended to Error.log in the startup folder. The connection
+            ' is closed first, and the method then returns.
+            If objConnection.State = ConnectionState.Open Then
+                objConnection.Close()
+            End If
             If Err.Number <> 0 Then
                 MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
                 File.AppendAllText(Application.StartupPath & "\Error.log", Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - " & "Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
@@ -424,6 +427,9 @@ Partial Public Class VisualRicevutaFiscale
                 Exit Sub
             End If
         Catch
+            If objConnection.State = ConnectionState.Open Then
+                objConnection.Close()
+            End If
             If Err.Number <> 0 Then
                 MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
                 File.AppendAllText(Application.StartupPath & "\Error.log", Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - " & "Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
