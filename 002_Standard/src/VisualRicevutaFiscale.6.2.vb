@@ -4,6 +4,8 @@ Imports System.IO
 Partial Public Class VisualRicevutaFiscale
     Inherits System.Windows.Forms.Form
 
+    Private riempifatturaRiuscita As Boolean
+
     Private Sub riempinumeri()
         On Error GoTo Errore
         Dim objCommandNum As OleDbCommand
@@ -73,6 +75,9 @@ Partial Public Class VisualRicevutaFiscale
         End If
         Exit Sub
 Errore:
+        If objDataReader1 IsNot Nothing AndAlso Not objDataReader1.IsClosed Then objDataReader1.Close()
+        If objDataReader IsNot Nothing AndAlso Not objDataReader.IsClosed Then objDataReader.Close()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
         If Err.Number <> 0 Then
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             File.AppendAllText(Application.StartupPath & "\Error.log", DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
@@ -104,6 +109,10 @@ Errore:
     Private Sub caricadatifattura()
 
         riempifattura()
+        If Not riempifatturaRiuscita Then
+            Button6.Enabled = False
+            Exit Sub
+        End If
         NumeroRighe = DataGridView1.RowCount
         ' This rounds up to whole pages of 20 rows: 20 rows gives Int(1.99) = 1, 21 rows gives
         ' Int(2.04) = 2, and 0 rows gives 0. Because n/20 always has a fractional part that is a
@@ -120,9 +129,9 @@ Errore:
             objConnection.Open()
         End If
 
+        Dim objDataReader As OleDbDataReader = Nothing
         Try
             Dim objCommand As OleDbCommand
-            Dim objDataReader As OleDbDataReader
             Dim strSQL
 
             ' IDF is an Integer, so only digits are concatenated into the SQL.
@@ -145,6 +154,7 @@ Errore:
 
         Catch ex As Exception
 
+            If objDataReader IsNot Nothing AndAlso Not objDataReader.IsClosed Then objDataReader.Close()
             DataGridView2.Rows(0).Cells(1).Value = (CStr(FIVA1) & "%")
             DataGridView2.Rows(1).Cells(1).Value = (CStr(FIVA2) & "%")
             DataGridView2.Rows(2).Cells(1).Value = (CStr(FIVA3) & "%")
@@ -158,6 +168,7 @@ Errore:
     Private Sub riempifattura()
 
         On Error GoTo Errore
+        riempifatturaRiuscita = False
 
         Dim objDataReader4 As OleDbDataReader
         Dim objCommand4 As OleDbCommand
@@ -344,6 +355,7 @@ Errore:
 
             objDataReader4.Close()
         End If
+        riempifatturaRiuscita = True
 
 
         If objConnection.State = ConnectionState.Open Then
@@ -359,6 +371,12 @@ Errore:
         If Err.Number <> 0 Then
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             File.AppendAllText(Application.StartupPath & "\Error.log", DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
+            If objDataReader12 IsNot Nothing AndAlso Not objDataReader12.IsClosed Then objDataReader12.Close()
+            If objDataReader IsNot Nothing AndAlso Not objDataReader.IsClosed Then objDataReader.Close()
+            If objDataReader1 IsNot Nothing AndAlso Not objDataReader1.IsClosed Then objDataReader1.Close()
+            If objDataReader3 IsNot Nothing AndAlso Not objDataReader3.IsClosed Then objDataReader3.Close()
+            If objDataReader4 IsNot Nothing AndAlso Not objDataReader4.IsClosed Then objDataReader4.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             Err.Clear()
             Exit Sub
         End If
