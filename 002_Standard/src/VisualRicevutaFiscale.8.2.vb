@@ -52,13 +52,14 @@ Partial Public Class VisualRicevutaFiscale
                     ' customer table.
                     MyCommand2.Parameters.AddWithValue("?", MyDatareader.Item(0))
                     Dim MyDatareader2 As OleDb.OleDbDataReader = MyCommand2.ExecuteReader()
-                    MyDatareader2.Read()
+                    If MyDatareader2.Read() Then
                     ' A customer of type "R", or one with both name fields empty, is shown by the
                     ' company field; otherwise the two name fields are joined with a space.
-                    If MyDatareader2.Item(12) = "R" Or (MyDatareader2.Item(2).ToString = "" And MyDatareader2.Item(3).ToString = "") Then 'Se azienda
+                    If MyDatareader2.Item(12).ToString = "R" Or (MyDatareader2.Item(2).ToString = "" And MyDatareader2.Item(3).ToString = "") Then 'Se azienda
                         DataGridView4.Rows(i).Cells(4).Value = MyDatareader2.Item(1).ToString
                     Else
                         DataGridView4.Rows(i).Cells(4).Value = MyDatareader2.Item(2).ToString & " " & MyDatareader2.Item(3).ToString
+                    End If
                     End If
                     MyDatareader2.Close()
                 Next
@@ -73,6 +74,7 @@ Partial Public Class VisualRicevutaFiscale
                 Exit Sub
             End If
         Catch ex As Exception
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             If Err.Number <> 0 Then
                 MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbNewLine & "Contattare il Fornitore del Software per segnalare l'errore.")
                 IO.File.AppendAllText(Application.StartupPath & "\Error.log", DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbNewLine)
