@@ -22,6 +22,7 @@ Partial Public Class ecommerce
         If MyConnection.State = ConnectionState.Closed Then
             MyConnection.Open()
         End If
+        Try
 
         Dim MyCommand As MySqlCommand
         Dim MyReader As MySqlDataReader
@@ -171,7 +172,9 @@ Partial Public Class ecommerce
             MsgBox("Prodotto Caricato.", MsgBoxStyle.Information)
         End If
 
-        If MyConnection.State = ConnectionState.Open Then MyConnection.Close()
+        Finally
+            If MyConnection.State = ConnectionState.Open Then MyConnection.Close()
+        End Try
     End Sub
 
     ''' <summary>
@@ -221,7 +224,8 @@ Partial Public Class ecommerce
         findsome = "SELECT * FROM Table20 WHERE CampoN2=" & Val(ComboBoxIDMag.Text) & " AND CODICE='" & ID & "'"
         Dim objCmdSelect As OleDbCommand
         objCmdSelect = New OleDbCommand(findsome, objConnection)
-        Dim objDR As OleDbDataReader
+        Dim objDR As OleDbDataReader = Nothing
+        Try
         objDR = objCmdSelect.ExecuteReader()
         objDR.Read()
         ' CampoN2 is the warehouse ID, so this counts rows of the same code already in the
@@ -290,10 +294,12 @@ Partial Public Class ecommerce
             Dim objdataSposta As OleDbDataAdapter
             objdataSposta = objCmdSpostaMag.ExecuteScalar()
         End If
-        objDR.Close()
+        Finally
+        If objDR IsNot Nothing Then objDR.Close()
         If objConnection.State = ConnectionState.Open Then
             objConnection.Close()
         End If
+        End Try
 
         SpostaLaMerce()
     End Sub
