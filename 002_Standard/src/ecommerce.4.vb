@@ -97,6 +97,7 @@ GestioneErrore:
         ' Connect Timeout is in seconds. An unreachable host fails after about 5 s, after the
         ' local move has already been written.
         Dim conn As MySqlConnection = New MySqlConnection("Data Source=" & TextBoxDBHost.Text & ";Database=" & TextBoxDBName.Text & ";User=" & TextBoxDBUser.Text & ";Password=" & TextBoxDBPass.Text & ";Connect Timeout=5;")
+        Try
         If conn.State = ConnectionState.Closed Then conn.Open()
         Dim cmd As MySqlCommand
         Dim dr As MySqlDataAdapter
@@ -110,7 +111,9 @@ GestioneErrore:
         ' The quantity is subtracted as given, with no floor at zero. A product_code with no
         ' matching row changes nothing.
         dr = cmd.ExecuteScalar
+        Finally
         If conn.State = ConnectionState.Open Then conn.Close()
+        End Try
 
         MsgBox("Quantità rimossa.", MsgBoxStyle.Information)
     End Sub
@@ -278,6 +281,7 @@ GestioneErrore:
         Dim cmd As OleDbCommand
         Dim dr As OleDbDataReader
         Dim objConnection0 As OleDbConnection = New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Principale.TextBox5.Text & ";Persist Security Info=False")
+        Try
         If objConnection0.State = ConnectionState.Closed Then objConnection0.Open()
         Dim sql As Object
         sql = "SELECT Count(*) FROM TipologieMerce"
@@ -333,5 +337,8 @@ GestioneErrore:
             Next
             DataGridViewMagazzino.Columns(12).HeaderText = DataGridViewMagazzino.Columns(12).HeaderText.ToString.TrimEnd("/"c)
         End If
+        Finally
+            objConnection0.Dispose()
+        End Try
     End Sub
 End Class
