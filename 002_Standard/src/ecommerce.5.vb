@@ -27,9 +27,13 @@ Partial Public Class ecommerce
         Dim objCommand As OleDbCommand = New OleDbCommand(SQLQ, objConnection)
         objCommand.Parameters.AddWithValue("?", "" & barcode)
         Dim objDataReader As OleDbDataReader = objCommand.ExecuteReader()
-        ' Read's result is not checked. A barcode with no matching row makes the following Item
-        ' call throw.
-        objDataReader.Read()
+        ' A barcode with no matching row closes the reader and the connection and returns an
+        ' empty description.
+        If Not objDataReader.Read() Then
+            objDataReader.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
+            Return descrizione
+        End If
         tipo = objDataReader.Item(12)
         SQLQ = "SELECT * FROM TipologieMerce  WHERE Tipologia=?"
         Dim objCommandTipo As OleDbCommand = New OleDbCommand(SQLQ, objConnection)
@@ -201,6 +205,7 @@ Partial Public Class ecommerce
         mydatareader.Read()
         RICcodbar = mydatareader.Item(0)
         mydatareader.Close()
+        If mysqlconn.State = ConnectionState.Open Then mysqlconn.Close()
         If RICcodbar > 0 Then
             Return True
         Else
@@ -229,9 +234,13 @@ Partial Public Class ecommerce
         TextBox6.Text = DataGridViewOnline.Item(2, DataGridViewOnline.CurrentRow.Index).Value
         TextBox4.Text = DataGridViewOnline.Item(3, DataGridViewOnline.CurrentRow.Index).Value
         TextBox5.Text = DataGridViewOnline.Item(4, DataGridViewOnline.CurrentRow.Index).Value
-        ' This call opens its own connection before the Try starts, so a database error here is
-        ' not handled by the Catch of this handler.
-        ComboBox4.Text = RicavaIvaOnlineDaID(DataGridViewOnline.Item(0, DataGridViewOnline.CurrentRow.Index).Value)
+        ' This call opens its own connection before the Try starts, so it has its own handler;
+        ' on a database error the VAT field is cleared.
+        Try
+            ComboBox4.Text = RicavaIvaOnlineDaID(DataGridViewOnline.Item(0, DataGridViewOnline.CurrentRow.Index).Value)
+        Catch ex As Exception
+            ComboBox4.Text = ""
+        End Try
         ComboBox3.Text = DataGridViewOnline.Item(8, DataGridViewOnline.CurrentRow.Index).Value
         ComboBoxCategoriaNome2.Text = DataGridViewOnline.Item(5, DataGridViewOnline.CurrentRow.Index).Value
         NumericUpDown5.Text = DataGridViewOnline.Item(6, DataGridViewOnline.CurrentRow.Index).Value
@@ -245,8 +254,8 @@ Partial Public Class ecommerce
         ComboBoxUrlImmagine.Items.Clear()
 
         PictureBox1.Image = PictureBox1.InitialImage
+        Dim mysqlconn As MySqlConnection = Nothing
         Try
-            Dim mysqlconn As MySqlConnection
             mysqlconn = New MySqlConnection("Data Source=" + TextBoxDBHost.Text + ";Database=" + TextBoxDBName.Text + ";User=" + TextBoxDBUser.Text + ";Password=" + TextBoxDBPass.Text + ";Connect Timeout=5;")
             If mysqlconn.State = ConnectionState.Closed Then mysqlconn.Open()
             ' The count shows 0 until the query succeeds, so a failed lookup never leaves the
@@ -296,6 +305,8 @@ Partial Public Class ecommerce
             ' Fields filled before the Try stay filled on failure. Only the picture is reset, and
             ' the confirmation message is not shown.
             PictureBox1.Image = PictureBox1.InitialImage
+        Finally
+            If mysqlconn IsNot Nothing Then mysqlconn.Close()
         End Try
 
     End Sub
@@ -348,6 +359,7 @@ Partial Public Class ecommerce
         mydatareader.Read()
         Peso = mydatareader.Item(19)
         mydatareader.Close()
+        If mysqlconn.State = ConnectionState.Open Then mysqlconn.Close()
 
         Return Peso
     End Function
