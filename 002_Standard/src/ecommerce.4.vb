@@ -88,7 +88,7 @@ GestioneErrore:
         If NumericUpDown2.Value < 1 Then
             MsgBox("Quantità non valida!", MsgBoxStyle.Exclamation) : Exit Sub
         End If
-        SPOSTANUOVAdaecommerce()
+        If SPOSTANUOVAdaecommerce() = False Then Exit Sub
         ScaricaOnLine()
         AggiornaTutto()
     End Sub
@@ -119,10 +119,13 @@ GestioneErrore:
     End Sub
     ''' <summary>
     ''' This only acts when ControlloNuovoProdotto returns False. The source warehouse is
-    ''' TextBoxIDmagazzino and the destination is ComboBoxIDMag.
+    ''' TextBoxIDmagazzino and the destination is ComboBoxIDMag. False means the new product could
+    ''' not be made, so nothing is moved.
     ''' </summary>
-    Private Sub SPOSTANUOVAdaecommerce()
-        If ControlloNuovoProdotto() = False Then
+    Private Function SPOSTANUOVAdaecommerce() As Boolean
+        Dim Nuovo As Object = ControlloNuovoProdotto()
+        If Nuovo Is Nothing Then Return False
+        If Nuovo = False Then
             ' RicavaIDtab20 returns 0 when the barcode is not found, so every statement below then
             ' targets CODICE='0'.
             Dim idtab20 As Integer = RicavaIDtab20(DataGridViewOnline.CurrentRow.Cells(2).Value)
@@ -211,8 +214,8 @@ GestioneErrore:
             ' This runs only after objConnection is closed again.
             SpostaLaMerce2()
         End If
-
-    End Sub
+        Return True
+    End Function
     ''' <summary>
     ''' Returns Merce.ID for the barcode. It returns 0 when no row matches, because Read fails and
     ''' dr(0) throws into the Catch, and 0 on any other error too.

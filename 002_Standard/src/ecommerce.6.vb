@@ -136,7 +136,7 @@ here:
             ";User=" & TextBoxDBUser.Text & _
             ";Password=" & TextBoxDBPass.Text & ";Connect Timeout=5;"
 
-        Dim objConnectionMysql As MySqlConnection = New MySqlConnection(strConn)
+        Using objConnectionMysql As MySqlConnection = New MySqlConnection(strConn)
 
         If objConnectionMysql.State = ConnectionState.Closed Then
             objConnectionMysql.Open()
@@ -223,6 +223,8 @@ here:
 
         'ricarico il datagridview
         CaricaMagazzinoOnLine()
+
+        End Using
 
     End Sub
 
@@ -427,8 +429,9 @@ here:
     End Function
 
     ''' <summary>
-    ''' Returns False and writes nothing if the barcode already exists. Otherwise it creates the
-    ''' Merce, Materiale, CARICO movement and Table20 rows and returns True.
+    ''' Returns False and writes nothing if the barcode already exists, and Nothing when no internal
+    ''' code can be made. Otherwise it creates the Merce, Materiale, CARICO movement and Table20 rows
+    ''' and returns True.
     ''' </summary>
     Function ControlloNuovoProdotto()
 
@@ -466,6 +469,10 @@ here:
             Dim NomeProdotto As String = DataGridViewOnline.Item(3, _
                        DataGridViewOnline.CurrentRow.Index).Value
             Dim CodInt As String = RicavaCodInt()
+            If CodInt Is Nothing Then
+                objConnection.Close()
+                Return Nothing
+            End If
             Dim QtaInt As Integer
             Dim TipologiaMagazzino As Integer = 22
 
