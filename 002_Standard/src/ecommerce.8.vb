@@ -153,6 +153,7 @@ Partial Public Class ecommerce
             dr.Close()
 
         End If
+        If objConnection2.State = ConnectionState.Open Then objConnection2.Close()
     End Sub
 
     ''' <summary>
@@ -241,7 +242,7 @@ Partial Public Class ecommerce
         strSQL = "UPDATE " & TextBoxIkaShopTab.Text & "hikashop_category SET category_left=" & LeftCorrente & ", category_right=" & RightCorrente & " WHERE category_type='status' and category_name<>'order status'"
         comm = New MySql.Data.MySqlClient.MySqlCommand(strSQL, objConnection2)
         dad = comm.ExecuteScalar()
-        strSQL = "UPDATE " & TextBoxIkaShopTab.Text & "hikashop_category SET category_left=" & RightCorrente & ", category_right=" & LeftCorrente & " WHERE category_type='status' and category_name='order status'"
+        strSQL = "UPDATE " & TextBoxIkaShopTab.Text & "hikashop_category SET category_left=" & LeftCorrente & ", category_right=" & RightCorrente & " WHERE category_type='status' and category_name='order status'"
         comm = New MySql.Data.MySqlClient.MySqlCommand(strSQL, objConnection2)
         dad = comm.ExecuteScalar()
         ' This SELECT uses the same filter as the count above, so exactly TotaleCat rows are read.
@@ -285,6 +286,8 @@ Partial Public Class ecommerce
         strSQL = "UPDATE " & TextBoxIkaShopTab.Text & "hikashop_category SET category_left=" & RightCorrente & ", category_right=" & IdCatCorrente & " WHERE  category_type='manufacturer' and category_name='Brands' "
         comm = New MySql.Data.MySqlClient.MySqlCommand(strSQL, objConnection3)
         dad4 = comm.ExecuteScalar()
+        If objConnection3.State = ConnectionState.Open Then objConnection3.Close()
+        If objConnection2.State = ConnectionState.Open Then objConnection2.Close()
     End Sub
 
     Private Sub PictureBox3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox3.Click
