@@ -114,6 +114,15 @@ Partial Public Class zCaricoMerce
 ' the message and writes to Error.log.
 Label1:
         If Err.Number Then
+            If reader3 IsNot Nothing AndAlso Not reader3.IsClosed Then
+                reader3.Close()
+            End If
+            If objConnection.State = ConnectionState.Open Then
+                objConnection.Close()
+            End If
+            If objConnection2.State = ConnectionState.Open Then
+                objConnection2.Close()
+            End If
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             ' Date parts are not zero-padded, so 9 hours 7 minutes is written as "9:7".
             Dim mystring() As String = {Date.Now.Day.ToString, "/", Date.Now.Month.ToString, "/", Date.Now.Year.ToString, " Ora:", CStr(Date.Now.Hour), ":", CStr(Date.Now.Minute), " - Error Number: ", CStr(Err.Number), " Line:", CStr(Err.Erl), " in Form ", Me.Name.ToString, " - Descrizione Tecnica: ", Err.Description, vbCrLf}
@@ -194,8 +203,8 @@ Label1:
             reader.Close()
 
 
-            If objConnectionbis.State = ConnectionState.Closed Then
-                objConnectionbis.Open()
+            If objConnectionbis.State = ConnectionState.Open Then
+                objConnectionbis.Close()
             End If
 
         Else
@@ -206,6 +215,12 @@ Label1:
         End If
 label1:
         If Err.Number Then
+            If objConnection.State = ConnectionState.Open Then
+                objConnection.Close()
+            End If
+            If objConnectionbis.State = ConnectionState.Open Then
+                objConnectionbis.Close()
+            End If
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim mystring() As String = {Date.Now.Day.ToString, "/", Date.Now.Month.ToString, "/", Date.Now.Year.ToString, " Ora:", CStr(Date.Now.Hour), ":", CStr(Date.Now.Minute), " - Error Number: ", CStr(Err.Number), " Line:", CStr(Err.Erl), " in Form ", Me.Name.ToString, " - Descrizione Tecnica: ", Err.Description, vbCrLf}
             File.AppendAllText(System.Windows.Forms.Application.StartupPath & "\Error.log", String.Concat(mystring))
@@ -554,7 +569,9 @@ Label1:
         riempicombomagazzini()
         riempiCombo()
 
-        ComboBox1.SelectedIndex = 0
+        If ComboBox1.Items.Count > 0 Then
+            ComboBox1.SelectedIndex = 0
+        End If
         ' Unchecking and rechecking makes CheckedChanged fire even when the button was already
         ' checked. That re-enables and focuses the barcode box.
         RadioButton1.Checked = False
