@@ -115,6 +115,12 @@ Partial Public Class zDelDDT
         End If
 
 Fine:
+        If myReader IsNot Nothing AndAlso Not myReader.IsClosed Then myReader.Close()
+        If myReader2 IsNot Nothing AndAlso Not myReader2.IsClosed Then myReader2.Close()
+        If myReader3 IsNot Nothing AndAlso Not myReader3.IsClosed Then myReader3.Close()
+        If objConnectionbis.State = ConnectionState.Open Then
+            objConnectionbis.Close()
+        End If
         If Err.Number <> 0 Then
             If objConnectionbis.State = ConnectionState.Open Then objConnectionbis.Close()
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
@@ -134,6 +140,7 @@ Fine:
             ' give 1 + 0.99 = 1 page, and 40 rows give 1 + 1.99 = 2 pages.
             NumPagine = CInt(Int(1 + (DataGridView1.Rows.Count / 20 - 0.01)))    'serve per calcolare il numero delle pagine da stampare. Se ha 21 righe ho 2 pagine.
         End If
+        If PrintPreviewDialog1 IsNot Nothing Then PrintPreviewDialog1.Dispose()
         PrintPreviewDialog1 = New PrintPreviewDialog
         PrintPreviewDialog1.Document = PrintDocument1
         ' An empty printer name on Principale leaves the document on its default printer.
@@ -141,6 +148,7 @@ Fine:
             PrintPreviewDialog1.Document.PrinterSettings.PrinterName = My.Forms.Principale.TextBox8.Text
         End If
         PrintPreviewDialog1.ShowDialog()
+        PrintPreviewDialog1.Dispose()
 
 
     End Sub
