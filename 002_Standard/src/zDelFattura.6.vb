@@ -63,6 +63,7 @@ Partial Public Class zDelFattura
 ' The error is shown to the user and appended to Error.log in the startup folder. The date and
 ' time are not zero-padded, so 9:05 is logged as "9:5".
 traperror:
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
         MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
         Dim path As String = Application.StartupPath & "\Error.log"
         IO.File.AppendAllText(path, DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
@@ -118,6 +119,7 @@ traperror:
         End If
         Exit Sub
 traperror:
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
         MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
         Dim path As String = Application.StartupPath & "\Error.log"
         IO.File.AppendAllText(path, DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
@@ -270,11 +272,12 @@ traperror:
             Dim cmdt As New MySqlCommand(strcon, objConnection)
             cmdt.Parameters.AddWithValue("@codice", IDf.ToString)
             Dim sdrt As MySqlDataReader = cmdt.ExecuteReader
-            sdrt.Read()
-            ComboBox6.Visible = True
-            TextBox13.Visible = True
-            TextBox13.Text = sdrt(1).ToString
-            ComboBox6.Text = sdrt(0).ToString
+            If sdrt.Read() Then
+                ComboBox6.Visible = True
+                TextBox13.Visible = True
+                TextBox13.Text = sdrt(1).ToString
+                ComboBox6.Text = sdrt(0).ToString
+            End If
             sdrt.Close()
         End If
         ' The connection is reopened here if it has been closed, because the following queries
@@ -380,6 +383,7 @@ traperror:
 
         Exit Sub
 traperror:
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
         MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
         Dim path As String = Application.StartupPath & "\Error.log"
         IO.File.AppendAllText(path, DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
