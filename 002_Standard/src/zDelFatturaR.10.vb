@@ -152,6 +152,8 @@ Partial Public Class zDelFatturaR
 
 fine:
         If Err.Number <> 0 Then
+            If RSIM IsNot Nothing AndAlso Not RSIM.IsClosed Then RSIM.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             strErrM = {"Unexpected error", Str(Err.Number), " in Form ", Me.Name.ToString, vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore."}
             MsgBox(String.Concat(strErrM))
             File.AppendAllText(Application.StartupPath & "\Error.log", DateTime.Now.Day.ToString + "/" + DateTime.Now.Month.ToString + "/" + DateTime.Now.Year.ToString + " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " + Err.Description + vbCrLf)
@@ -210,6 +212,8 @@ fine:
         End If
 fine:
         If Err.Number <> 0 Then
+            If RSIM IsNot Nothing AndAlso Not RSIM.IsClosed Then RSIM.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             strErrM = {"Unexpected error", Str(Err.Number), " in Form ", Me.Name.ToString, vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore."}
             MsgBox(String.Concat(strErrM))
             File.AppendAllText(Application.StartupPath & "\Error.log", DateTime.Now.Day.ToString + "/" + DateTime.Now.Month.ToString + "/" + DateTime.Now.Year.ToString + " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " + Err.Description + vbCrLf)
