@@ -559,7 +559,7 @@ Partial Public Class VisualFatturaR
 
 
             ' Resetting the shared counters here lets the next print job start again at page 1 and
-            ' row 0. The last page is the only place they are reset.
+            ' row 0. They are also reset when an error ends the page.
             e.HasMorePages = False
             STARTC = 0
             ENDC = 0
@@ -587,6 +587,10 @@ ErrHandler:
         ' The normal path also falls through into this label. Err.Number is then 0, so the message
         ' and the log entry appear only after a real error has jumped here.
         If Err.Number <> 0 Then
+            STARTC = 0
+            ENDC = 0
+            NumPagParziale = 1
+            RIGHEfatte = 0
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim FILE_NAME As String = Application.StartupPath & "\Error.log"
             System.IO.File.AppendAllText(FILE_NAME, Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
