@@ -188,7 +188,7 @@ Partial Public Class VisualFatturaR
                     Dim Righe As Integer
                     ' Wrapped line count for long descriptions. For example, 80 characters give
                     ' Int(2.29) + 1 = 3 lines of 35, 35 and 10.
-                    Righe = CInt(Int(DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length / 35) + 1)
+                    Righe = CInt((DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length - 1) \ 35 + 1)
                     Dim Len As Integer = 0
                     For K As Integer = 0 To Righe - 1
                         ' Full 35-character chunks are taken while text remains past the chunk;
@@ -601,9 +601,9 @@ Partial Public Class VisualFatturaR
             NumeroRighe = 0
 
             For i As Integer = 0 To DataGridView1.Rows.Count - 1
-                ' Each row counts as Int(length / 35) + 1 lines, so long descriptions take more
+                ' Each row counts as (length - 1) \ 35 + 1 lines, so long descriptions take more
                 ' than one slot in the page count.
-                NumeroRighe = NumeroRighe + (Int(DataGridView1.Rows(i).Cells(3).Value.ToString.Length / 35) + 1)
+                NumeroRighe = NumeroRighe + ((DataGridView1.Rows(i).Cells(3).Value.ToString.Length - 1) \ 35 + 1)
             Next
 
             ' Subtracting 0.01 keeps an exact multiple from adding an empty page. For example, 40
@@ -625,6 +625,11 @@ error1:
         ' The normal path also falls through to this label. Err.Number is 0 then, so nothing is
         ' shown or logged.
         If Err.Number <> 0 Then
+            STARTC = 0
+            ENDC = 0
+            NumPagParziale = 1
+            RIGHEfatte = 0
+            RigaI = 0
             MsgBox("Unexpected error" + Err.Number.ToString + " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim SavePath As String = Application.StartupPath & "\Error.log"
             ' Each error appends one line to Error.log in the program folder. Err.Erl is 0 because
