@@ -102,6 +102,7 @@ Partial Public Class zVisualFatturaR
         Exit Sub
 errLoad:
         If Err.Number <> 0 Then
+            If objConnection.State = 1 Then objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             ' The date and time parts are not zero-padded. For example, 9 hours and 5 minutes is
             ' logged as "Ora:9:5".
@@ -259,6 +260,7 @@ errLoad:
         Exit Sub
 errriempiart:
         If Err.Number <> 0 Then
+            If objConnection.State = 1 Then objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             File.AppendAllText(Application.StartupPath & "\Error.log", Now.Day.ToString & "/" & Now.Month.ToString & "/" & Now.Year.ToString & " Ora:" & Now.Hour & ":" & Now.Minute & " - Error Number: " & Err.Number & " Line:" & Erl() & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
             Exit Sub
@@ -298,9 +300,9 @@ errriempiart:
         ' There is no Exit Sub before errr1, so a successful run falls into the handler.
         ' Err.Number is then 0, and nothing is shown or logged.
         If objConnection.State = 1 Then objConnection.Close()
-' After an error, the connection is left as it was when the error occurred.
 errr1:
         If Err.Number <> 0 Then
+            If objConnection.State = 1 Then objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             File.AppendAllText(Application.StartupPath & "\Error.log", Now.Day.ToString & "/" & Now.Month.ToString & "/" & Now.Year.ToString & " Ora:" & Now.Hour & ":" & Now.Minute & " - Error Number: " & Err.Number & " Line:" & Erl() & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
             Exit Sub
