@@ -175,7 +175,7 @@ Partial Public Class zVisualFatturaR
                     ' Long descriptions are cut into 35-character chunks printed on consecutive
                     ' lines, with the amounts on the last line. For 80 characters, Int(80/35)+1 =
                     ' 3 chunks: 0-35, 35-70 and 70-80.
-                    Dim NumeroIterazioni As Integer = Int(DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length / 35) + 1
+                    Dim NumeroIterazioni As Integer = (DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length - 1) \ 35 + 1
                     Dim Spazio As Integer = 0
                     For j = 0 To NumeroIterazioni - 1
                         If DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length > (j + 1) * 35 Then
@@ -583,9 +583,9 @@ Partial Public Class zVisualFatturaR
             NumPagParziale = 1
             NumeroRighe = 0
             For i = 0 To DataGridView1.Rows.Count - 1
-                ' Each grid row reserves Int(length/35)+1 lines, so an 80-character description
+                ' Each grid row reserves (length - 1) \ 35 + 1 lines, so an 80-character description
                 ' counts as 3.
-                NumeroRighe = NumeroRighe + (Int(DataGridView1.Rows(i).Cells(3).Value.ToString.Length / 35) + 1)
+                NumeroRighe = NumeroRighe + ((DataGridView1.Rows(i).Cells(3).Value.ToString.Length - 1) \ 35 + 1)
             Next
             ' This rounds up to whole pages. 30 lines at 12 per page gives Int(3.49) = 3, while 24
             ' lines gives Int(2.99) = 2.
@@ -613,6 +613,11 @@ Err_PrintDocument:
 
         ' Errors are shown to the user and appended to Error.log in the application folder.
         If Err.Number <> 0 Then
+            STARTC = 0
+            ENDC = 0
+            NumPagParziale = 1
+            RIGHEfatte = 0
+            RigaI = 0
             MsgBox("Unexpected error" + Err.Number.ToString + " in Form " + Me.Name.ToString + vbCr & vbLf + "Contattare il Fornitore del Software per segnalare l'errore.")
             System.IO.File.AppendAllText(Application.StartupPath & "\Error.log", DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCr & vbLf)
             If DR2 IsNot Nothing AndAlso Not DR2.IsClosed Then DR2.Close()
