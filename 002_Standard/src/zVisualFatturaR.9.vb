@@ -625,6 +625,10 @@ Partial Public Class zVisualFatturaR
 ' The normal path also falls through here. Err.Number is then 0, and nothing is shown or logged.
 Errore:
         If Err.Number <> 0 Then
+            STARTC = 0
+            ENDC = 0
+            NumPagParziale = 1
+            RIGHEfatte = 0
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             ' Appends one line per error to Error.log in the application folder, with the date in
             ' day/month/year order.
