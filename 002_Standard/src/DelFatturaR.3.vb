@@ -162,9 +162,9 @@ Partial Public Class DelFatturaR
                     Dim lunghezza As Integer
                     lunghezza = 0
 
-                    ' The line count is the length divided by 35, floored, plus one. For example,
+                    ' The line count is the length less one, divided by 35, floored, plus one. For example,
                     ' 50 characters gives Int(1.43) + 1 = 2 chunks, of 35 and 15 characters.
-                    Cicli = Int(DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length / 35) + 1
+                    Cicli = (DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length - 1) \ 35 + 1
                     ' Divido il titolo in righe di 35 caratteri
                     For q = 0 To Cicli - 1
                         ' Every chunk except the last takes exactly 35 characters. The last chunk
@@ -553,9 +553,9 @@ Partial Public Class DelFatturaR
             NumPagParziale = 1
             NumeroRighe = 0
             For riga = 0 To Me.DataGridView1.Rows.Count - 1
-                ' Each grid row needs the description length divided by 35, floored, plus one
+                ' Each grid row needs the description length less one, divided by 35, floored, plus one
                 ' slot. For example, a 40-character description needs 2 slots.
-                NumeroRighe = NumeroRighe + (Int(DataGridView1.Rows(riga).Cells(3).Value.ToString.Length / 35) + 1)
+                NumeroRighe = NumeroRighe + ((DataGridView1.Rows(riga).Cells(3).Value.ToString.Length - 1) \ 35 + 1)
             Next
 
             ' Subtracting 0.01 stops an exact multiple from adding an empty page. For example,
@@ -581,6 +581,11 @@ errore:
         ' Normal flow also reaches this label, and Err.Number 0 means the page printed without
         ' error.
         If Err.Number <> 0 Then
+            STARTC = 0
+            ENDC = 0
+            NumPagParziale = 1
+            RIGHEfatte = 0
+            RigaI = 0
             MsgBox("Unexpected error" & Err.Number.ToString() & " in Form " & Me.Name.ToString() & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             ' Each entry is appended to Error.log in the startup folder, with day/month/year and
             ' no zero padding.
