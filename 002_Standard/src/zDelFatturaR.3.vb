@@ -8,8 +8,8 @@ Partial Public Class zDelFatturaR
 
     ''' <summary>
     ''' This runs once per printed page. Paging state (STARTC, ENDC, RigaI, RIGHEfatte,
-    ''' NumPagParziale, NumPagine) lives in form fields and carries over between calls. Only the
-    ''' last page resets it for the next print.
+    ''' NumPagParziale, NumPagine) lives in form fields and carries over between calls. The last
+    ''' page, or an error, resets it for the next print.
     ''' </summary>
     Private Sub PrintDocument1_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument1.PrintPage
         ' Until the next On Error, a failure here is ignored, such as a missing background
@@ -170,7 +170,7 @@ Partial Public Class zDelFatturaR
                     ' A long description is cut into chunks of 35 characters. For example, a
                     ' 50-character text gives Int(50 / 35) + 1 = 2 chunks: 35 characters, then
                     ' the remaining 15.
-                    Dim Frazioni As Integer = Int(Me.DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length / 35) + 1
+                    Dim Frazioni As Integer = (Me.DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length - 1) \ 35 + 1
                     Dim Caratteri As Integer = 0
                     Dim Fx As Integer
                     For Fx = 0 To Frazioni - 1
@@ -577,9 +577,9 @@ Partial Public Class zDelFatturaR
             NumPagParziale = 1
             NumeroRighe = 0
             For I = 0 To Me.DataGridView1.Rows.Count - 1
-                ' NumeroRighe is rebuilt as the printed-line total, with Int(length / 35) + 1
+                ' NumeroRighe is rebuilt as the printed-line total, with (length - 1) \ 35 + 1
                 ' lines per grid row. For example, a 50-character description counts 2 lines.
-                NumeroRighe += Int(Me.DataGridView1.Rows(I).Cells(3).Value.ToString.Length / 35) + 1
+                NumeroRighe += (Me.DataGridView1.Rows(I).Cells(3).Value.ToString.Length - 1) \ 35 + 1
             Next
             ' The 0.01 keeps an exact multiple from adding an empty page. With 20 lines per
             ' page, 40 lines give Int(2.99) = 2 pages and 41 lines give Int(3.04) = 3.
@@ -607,6 +607,11 @@ L0:
         NIva.Dispose()
         ' A normal run also reaches L0. Err.Number is then 0, and nothing is shown or logged.
         If Err.Number <> 0 Then
+            STARTC = 0
+            ENDC = 0
+            NumPagParziale = 1
+            RIGHEfatte = 0
+            RigaI = 0
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             ' ....Procedure per l'eventuale tracciatura dell'errore su file di log.
             Dim fErrore As String = Application.StartupPath & "\Error.log"
