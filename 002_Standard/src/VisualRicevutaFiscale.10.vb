@@ -551,6 +551,18 @@ Errore:
             File.AppendAllText(errore, DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
         Else
         End If
+        If REC IsNot Nothing AndAlso Not REC.IsClosed Then
+            REC.Close()
+        End If
+        If objConnection.State = ConnectionState.Open Then
+            objConnection.Close()
+        End If
+        F.Dispose()
+        S.Dispose()
+        T.Dispose()
+        Q.Dispose()
+        SF.Dispose()
+        FS.Dispose()
         'END RICEVUTA FISCALE
     End Sub
 End Class
