@@ -11,8 +11,8 @@ Partial Public Class VisualRicevutaFiscale
     Private Sub PrintDocument1_PrintPage(ByVal sender As System.Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument1.PrintPage
         On Error Resume Next
         Dim command As New OleDbCommand
-        ' Opened only when closed, and closed again only at the end of a page that prints without
-        ' error.
+        ' Opened only when closed, and closed again at the end of each page, also when an error
+        ' stops it.
         If objConnection.State = ConnectionState.Closed Then
             objConnection.Open()
         End If
@@ -27,8 +27,8 @@ Partial Public Class VisualRicevutaFiscale
         Dim MyFontDatiIntestazione As New Font("Arial", 7, FontStyle.Bold)
         'Cancello l'area per la stampa
         e.Graphics.DrawImage(ArcImg.PictureBox1.Image, 0, 0, 800, 1200)
-        ' From here on any error jumps to ImageDati. This skips the remaining drawing, the
-        ' page-state updates and the connection close, and HasMorePages stays False, so printing
+        ' From here on any error jumps to ImageDati. This skips the remaining drawing and the
+        ' page-state updates, and HasMorePages stays False, so printing
         ' ends on that page. Errors before this line are passed over by Resume Next.
         On Error GoTo ImageDati
 
@@ -175,8 +175,8 @@ Partial Public Class VisualRicevutaFiscale
                 Else
                     Dim RR, z As Integer
                     ' Number of 35-character chunks. For example, a 50-character description gives
-                    ' Int(50/35 + 1) = 2: 35 characters, then 15.
-                    RR = Int(DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length / 35 + 1)
+                    ' (50 - 1) \ 35 + 1 = 2: 35 characters, then 15; 35 characters give 1.
+                    RR = (DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length - 1) \ 35 + 1
                     z = 0
                     For t = 0 To RR - 1
                         If DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length > (t + 1) * 35 Then
@@ -566,9 +566,9 @@ Partial Public Class VisualRicevutaFiscale
             NumPagParziale = 1
             NumeroRighe = 0
             For w = 0 To DataGridView1.Rows.Count - 1
-                ' Each grid row counts Int(length/35) + 1 lines; for example, a 50-character
-                ' description counts 2.
-                NumeroRighe = NumeroRighe + (Int(DataGridView1.Rows(w).Cells(3).Value.ToString.Length / 35) + 1)
+                ' Each grid row counts (length - 1) \ 35 + 1 lines; for example, a 50-character
+                ' description counts 2 and a 35-character one 1.
+                NumeroRighe = NumeroRighe + ((DataGridView1.Rows(w).Cells(3).Value.ToString.Length - 1) \ 35 + 1)
             Next
             ' Page count is rounded up by subtracting 0,01 before Int. For example, with 20 lines
             ' per page, 40 lines give Int(2,99) = 2 and 41 give Int(3,04) = 3; an empty grid gives
@@ -589,12 +589,20 @@ Partial Public Class VisualRicevutaFiscale
 
 ImageDati:
         If Err.Number <> 0 Then
+            If objReader IsNot Nothing AndAlso Not objReader.IsClosed Then objReader.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             ' The error is shown with its number and the form name, then appended to Error.log in
             ' the startup folder with day/month/year and hour:minute.
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.", MsgBoxStyle.OkOnly)
             Dim ErrorLog As String = Application.StartupPath & "\Error.log"
             File.AppendAllText(ErrorLog, DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
         End If
+        MyFont8.Dispose()
+        MyFont.Dispose()
+        MyFontBold.Dispose()
+        MyFontCustomer.Dispose()
+        MyFontCompanyName.Dispose()
+        MyFontDatiIntestazione.Dispose()
 
     End Sub
 
