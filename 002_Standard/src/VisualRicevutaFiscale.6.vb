@@ -185,6 +185,7 @@ L0:
 
 L0:
         If Err.Number <> 0 Then
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbNewLine & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim directory As String = Application.StartupPath & "\Error.log"
             File.AppendAllText(directory, Now.Day.ToString & "/" & Now.Month.ToString & "/" & Now.Year.ToString & " Ora:" & Now.Hour & ":" & Now.Minute & " - " & "Error Number: " & Err.Number & " " & "Line:" & Err.Erl & " " & "in" & " " & "Form" & " " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbNewLine)
