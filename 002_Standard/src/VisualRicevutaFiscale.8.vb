@@ -2,6 +2,7 @@ Imports System.Data.OleDb
 Partial Public Class VisualRicevutaFiscale
     Inherits System.Windows.Forms.Form
 
+    Private riempifatturaRiuscita As Boolean
 
     ''' <summary>
     ''' Shows the four VAT rates stored for receipt IDF and passes them to riempiiva. Any failure,
@@ -11,12 +12,12 @@ Partial Public Class VisualRicevutaFiscale
     Private Sub RiempicomboIVA(ByVal IDF As Integer)
 
         If objConnection.State = ConnectionState.Closed Then objConnection.Open()
+        Dim objDataReader1 As OleDbDataReader = Nothing
         Try
 
             Dim sqlstring1
             sqlstring1 = "SELECT iva1,iva2,iva3,iva4 FROM IvaRicFisc WHERE IDfattura=" & IDF & ""
             Dim objCommand1 As New OleDbCommand(sqlstring1, objConnection)
-            Dim objDataReader1 As OleDbDataReader
             objDataReader1 = objCommand1.ExecuteReader()
             objDataReader1.Read()
             DataGridView2.Rows(0).Cells(1).Value = objDataReader1(0) & "%"
@@ -26,6 +27,7 @@ Partial Public Class VisualRicevutaFiscale
             riempiiva(objDataReader1(0), objDataReader1(1), objDataReader1(2), objDataReader1(3))
             objDataReader1.Close()
         Catch ex As Exception
+            If objDataReader1 IsNot Nothing AndAlso Not objDataReader1.IsClosed Then objDataReader1.Close()
             DataGridView2.Rows(0).Cells(1).Value = CStr(FIVA1) & "%"
             DataGridView2.Rows(1).Cells(1).Value = CStr(FIVA2) & "%"
             DataGridView2.Rows(2).Cells(1).Value = CStr(FIVA3) & "%"
@@ -40,6 +42,7 @@ Partial Public Class VisualRicevutaFiscale
 
         'Questa Sub è soggetta a gestione errori generalizzata
         On Error GoTo GESTIONE_ERRORE
+        riempifatturaRiuscita = True
 
         ' With On Error GoTo, the first failing statement jumps to GESTIONE_ERRORE and the rest of
         ' the load is skipped. Non-numeric text in ComboBox7 or ComboBox1, or no receipt for that
@@ -212,6 +215,8 @@ Partial Public Class VisualRicevutaFiscale
 ' logged.
 GESTIONE_ERRORE: '------ INIZIO GESTIONE EVENTUALI ERRORI > VIS FORM NON TRADOTTA ---------
         If Err.Number <> 0 Then
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
+            riempifatturaRiuscita = False
 
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & _
                    vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
@@ -378,6 +383,8 @@ GESTIONE_ERRORE: '------ INIZIO GESTIONE EVENTUALI ERRORI > VIS FORM NON TRADOTT
 
 GESTIONE_ERRORE: '------ INIZIO GESTIONE EVENTUALI ERRORI > VIS FORM NON TRADOTTA ---------
         If Err.Number <> 0 Then
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
+            riempifatturaRiuscita = False
 
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & _
                    vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
