@@ -534,6 +534,7 @@ L0:
 L0:
 
         If Err.Number <> 0 Then
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
 
             MsgBox("Unexpected error" & Err.Number.ToString + " in Form " & Me.Name.ToString + vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             'generazione del file di log errore
@@ -612,6 +613,7 @@ L0:
 L0:
 
         If Err.Number <> 0 Then
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString + " in Form " & Me.Name.ToString + vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             'generazione del file di log errore
             System.IO.File.AppendAllText(System.Windows.Forms.Application.StartupPath & "\Error.log", Date.Now.Day.ToString + "/" + Date.Now.Month.ToString + "/" + Date.Now.Year.ToString + " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " + Err.Number.ToString + " Line:" + Erl.ToString + " in Form " + Me.Name.ToString + " - Descrizione Tecnica: " + Err.Description + vbCrLf)
@@ -643,6 +645,10 @@ L0:
     Private Sub caricadatifattura()
         'RIEMPIE LA GRIGLIA
         riempifattura()
+        If Not riempifatturaRiuscita Then
+            Button6.Enabled = False
+            Exit Sub
+        End If
 
         'RIMPIE IL NUMERO DI RIGHE
         NumeroRighe = DataGridView1.RowCount
