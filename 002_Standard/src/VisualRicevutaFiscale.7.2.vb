@@ -134,9 +134,8 @@ Partial Public Class VisualRicevutaFiscale
 					importovalftotale = Math.Round((prezzoprov + ((prezzoprov - scontoprov / quantitàprov) * tagglioStorno / 100)) * quantitàprov - scontoprov, 2, MidpointRounding.AwayFromZero)
 					DataGridView1.Rows(i).Cells(8).Value = importovalftotale
 				Else
-					' Int truncates, so a discount such as 0,50 counts as zero and comes here. In
-					' this branch the discount is subtracted per unit, and the result is
-					' multiplied by the quantity.
+					' Only a zero discount comes here. In this branch the discount is
+					' subtracted per unit, and the result is multiplied by the quantity.
 					Dim SCO As Integer
 					' The rounding applies to the unit amount before it is multiplied by the
 					' quantity, and the product is not rounded again. Example: price 10,05, rate
@@ -214,6 +213,8 @@ Partial Public Class VisualRicevutaFiscale
 
         Exit Sub
 erroregenerico:
+        If reader500 IsNot Nothing AndAlso Not reader500.IsClosed Then reader500.Close()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
         If Err.Number <> 0 Then
             MsgBox("Unexpected error" + Err.Number.ToString + " in Form " + Me.Name.ToString + vbCrLf + "Contattare il Fornitore del Software per segnalare l'errore.")
             File.AppendAllText(Application.StartupPath + "\Error.log", DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
@@ -425,6 +426,8 @@ erroregenerico:
 
         Exit Sub
 erroregenerico:
+        If reader IsNot Nothing AndAlso Not reader.IsClosed Then reader.Close()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
         If Err.Number <> 0 Then
             MsgBox("Unexpected error" + Err.Number.ToString + " in Form " + Me.Name.ToString + vbCrLf + "Contattare il Fornitore del Software per segnalare l'errore.")
             File.AppendAllText(Application.StartupPath + "\Error.log", DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
