@@ -50,8 +50,7 @@ Partial Public Class VisualRicevutaFiscale
         objCommandFatture.Parameters.AddWithValue("?", ComboBox1.Text)
         objDataReaderFatture = objCommandFatture.ExecuteReader()
         objDataReaderFatture.Read()
-        ' If no receipt matches this number and year, the error path runs, and the connection is
-        ' left open.
+        ' If no receipt matches this number and year, the error path runs.
         IdRicevuta = objDataReaderFatture(0)
         objDataReaderFatture.Close()
 
@@ -82,6 +81,7 @@ Partial Public Class VisualRicevutaFiscale
 ' logged.
 errore:
         If (Err.Number <> 0) Then
+            If (objConnection.State = ConnectionState.Open) Then objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbNewLine & "Contattare il Fornitore del Software per segnalare l'errore.")
             IO.File.AppendAllText(Application.StartupPath & "\Error.log", Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - " & "Error Number: " & Err.Number & " Line:" & Erl() & " in Form " & Me.Name.ToString & " - " & "Descrizione Tecnica: " & Err.Description & vbNewLine)
             Exit Sub
@@ -124,10 +124,10 @@ errore:
             Else
                 NumeroRighe = 0
                 For rowIndex As Integer = 0 To DataGridView1.Rows.Count - 1
-                    ' Each description in column 3 takes Int(length/35) + 1 printed lines, so 40
-                    ' characters take 2 lines. Every row must hold a value there, because Nothing
-                    ' raises an exception.
-                    NumeroRighe = NumeroRighe + (Int(DataGridView1.Rows(rowIndex).Cells(3).Value.ToString.Length / 35) + 1)
+                    ' Each description in column 3 takes (length - 1) \ 35 + 1 printed lines, so 35
+                    ' characters take 1 line and 40 take 2. Every row must hold a value there,
+                    ' because Nothing raises an exception.
+                    NumeroRighe = NumeroRighe + ((DataGridView1.Rows(rowIndex).Cells(3).Value.ToString.Length - 1) \ 35 + 1)
                 Next
 
                 'Qui facciamo una veirifca sul numero massimo di righe contenibili: secondo l'impostazione attuale sono o 14 o 20
