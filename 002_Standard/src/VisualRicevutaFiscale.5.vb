@@ -71,10 +71,11 @@ Partial Public Class VisualRicevutaFiscale
             Next
             objReader23.Close()
         End If
-        ' Closed here only on the success path.
+        ' Closed here on the success path, and in the handler below on the error path.
         If Me.objConnection.State = ConnectionState.Open Then Me.objConnection.Close()
 erroredelete:
         If Err.Number <> 0 Then
+            If Me.objConnection.State = ConnectionState.Open Then Me.objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString() & vbCrLf & _
             "Contattare il Fornitore del Software per segnalare l'errore." _
            )
@@ -117,6 +118,7 @@ erroredelete:
         If Me.objConnection.State = ConnectionState.Open Then Me.objConnection.Close()
 erroredelete:
         If Err.Number <> 0 Then
+            If Me.objConnection.State = ConnectionState.Open Then Me.objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString() & vbCrLf & _
             "Contattare il Fornitore del Software per segnalare l'errore." _
            )
