@@ -157,8 +157,7 @@ ErrorHandler:
         Dim cmd As New OleDbCommand(sSqlDoppione, objConnection)
         cmd.Parameters.AddWithValue("?", nome)
         Dim reader As OleDbDataReader = cmd.ExecuteReader()
-        ' If no item has this code, Read finds no row, reading the columns raises an error, and
-        ' the reader and connection are left open.
+        ' If no item has this code, Read finds no row and reading the columns raises an error.
         reader.Read()
         TextBox11.Text = reader.Item(1).ToString
         TextBox12.Text = reader.Item(5).ToString
@@ -167,6 +166,7 @@ ErrorHandler:
         Exit Sub
 ErrorHandler:
         If Err.Number <> 0 Then
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             AppendAllText(Application.StartupPath & "\Error.log", Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " " & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
             Exit Sub
