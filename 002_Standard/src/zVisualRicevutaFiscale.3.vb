@@ -191,8 +191,8 @@ Partial Public Class zVisualRicevutaFiscale
                     ' The description is split into 35-character chunks. Each chunk except the
                     ' last moves down one slot. The last chunk stays on the current slot, so the
                     ' amounts and the quantity print beside it. For example, 50 characters gives
-                    ' Int(50/35)+1 = 2 chunks: 35 characters, then 15.
-                    RigheAssegnabili = Int((DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length / 35)) + 1
+                    ' (50 - 1) \ 35 + 1 = 2 chunks: 35 characters, then 15; 35 characters give 1.
+                    RigheAssegnabili = (DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length - 1) \ 35 + 1
                     LunPrec = 0
                     For j = 0 To RigheAssegnabili - 1
                         If DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length > (j + 1) * 35 Then
@@ -583,9 +583,9 @@ Partial Public Class zVisualRicevutaFiscale
 
             NumeroRighe = 0
             For x = 0 To DataGridView1.Rows.Count - 1
-                ' Each grid row counts as Int(length/35)+1 lines. For example, a 40-character
-                ' description counts as 2.
-                NumeroRighe = NumeroRighe + Int((DataGridView1.Rows(x).Cells(3).Value.ToString.Length / 35)) + 1
+                ' Each grid row counts as (length - 1) \ 35 + 1 lines. For example, a 40-character
+                ' description counts as 2 and a 35-character one as 1.
+                NumeroRighe = NumeroRighe + (DataGridView1.Rows(x).Cells(3).Value.ToString.Length - 1) \ 35 + 1
             Next
 
             ' This gives the page count rounded up, with the 0.01 keeping exact multiples from
