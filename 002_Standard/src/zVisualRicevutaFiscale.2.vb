@@ -138,10 +138,10 @@ errore:
             Else
                 NumeroRighe = 0
                 For C As Integer = 0 To DataGridView1.Rows.Count - 1
-                    ' Each row takes one printed line, plus one more for every full 35 characters
-                    ' of the column 3 text. For example, 40 characters give Int(1.14) + 1 = 2
-                    ' lines.
-                    NumeroRighe = NumeroRighe + (Int(DataGridView1.Rows(C).Cells(3).Value.ToString.Length / 35)) + 1
+                    ' Each row takes one printed line for every 35 characters, or part of them, of
+                    ' the column 3 text. For example, 35 characters give 1 line and 40 give
+                    ' (40 - 1) \ 35 + 1 = 2 lines.
+                    NumeroRighe = NumeroRighe + (DataGridView1.Rows(C).Cells(3).Value.ToString.Length - 1) \ 35 + 1
                 Next
                 ' Pages hold 20 rows only when no row needs a second line. Otherwise they hold 14.
                 If NumeroRighe = DataGridView1.Rows.Count Then
