@@ -44,10 +44,10 @@ Partial Public Class zVisualRicevutaFiscale
                 'rispetto ad ogni singola riga (3 se minore di 36 cifre ); non è detto che ad ogni riga corrisponda una pagina ( divide per le righe che vuole l'utente)
                 NumeroRighe = 0
                 For I As Integer = 0 To DataGridView1.Rows.Count - 1
-                    ' Each description in cell 3 counts as Int(length / 35) + 1 print lines, so 34
-                    ' characters give 1 line, exactly 35 give 2 and 70 give 3. A row whose cell 3
+                    ' Each description in cell 3 counts as (length - 1) \ 35 + 1 print lines, so 35
+                    ' characters give 1 line, 36 give 2 and 71 give 3. A row whose cell 3
                     ' is Nothing raises an exception, and this Sub has no error handler.
-                    NumeroRighe = NumeroRighe + (Int(DataGridView1.Rows.Item(I).Cells(3).Value.ToString.Length / 35) + 1)
+                    NumeroRighe = NumeroRighe + ((DataGridView1.Rows.Item(I).Cells(3).Value.ToString.Length - 1) \ 35 + 1)
                 Next
                 ' 20 rows fit on a page only while no description wraps; one wrapped row drops the
                 ' whole receipt to 14 rows per page.
