@@ -629,6 +629,12 @@ Errore:
             End If
 
         End If
+        FontNormale.Dispose()
+        FontNormale1.Dispose()
+        FontGrassetto.Dispose()
+        FontCorpo.Dispose()
+        FontIntestazione.Dispose()
+        FontStampataStretta.Dispose()
 
     End Sub
 
