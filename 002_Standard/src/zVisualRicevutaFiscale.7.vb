@@ -12,6 +12,8 @@ Imports System.IO
 Partial Public Class zVisualRicevutaFiscale
     Inherits System.Windows.Forms.Form
 
+    Private riempifatturaRiuscita As Boolean
+
     Private Sub riempinumeri()
         ' Any runtime error jumps to label 10, which shows the error number and appends a line to
         ' Error.log in the application's startup folder.
@@ -79,6 +81,10 @@ Partial Public Class zVisualRicevutaFiscale
 
     Private Sub caricadatifattura()
         riempifattura()
+        If Not riempifatturaRiuscita Then
+            Button6.Enabled = False
+            Exit Sub
+        End If
         NumeroRighe = DataGridView1.RowCount
         ' Pages hold 20 rows, rounded up. 20 rows give Int(1.99) = 1, 21 rows give Int(2.04) = 2
         ' and 40 rows give 2. An empty grid gives Int(0.99) = 0.
@@ -125,6 +131,7 @@ Partial Public Class zVisualRicevutaFiscale
 
         ' Errors go to the same kind of handler as in riempinumeri.
         On Error GoTo 10
+        riempifatturaRiuscita = True
 
         cancellafattura()
 
@@ -274,6 +281,7 @@ Partial Public Class zVisualRicevutaFiscale
         Exit Sub
 10:     If Err.Number <> 0 Then
             If objConnection.State = ConnectionState.Open Then objConnection.Close()
+            riempifatturaRiuscita = False
             MsgBox("Unexpected error " & Err.Number.ToString & " in Form " & Me.Name.ToString & vbNewLine & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim AppPath = System.Windows.Forms.Application.StartupPath & "\Error.log"
             System.IO.File.AppendAllText(AppPath, Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbNewLine)
@@ -407,6 +415,7 @@ Partial Public Class zVisualRicevutaFiscale
         Exit Sub
 10:     If Err.Number <> 0 Then
             If objConnection.State = ConnectionState.Open Then objConnection.Close()
+            riempifatturaRiuscita = False
             MsgBox("Unexpected error " & Err.Number.ToString & " in Form " & Me.Name.ToString & vbNewLine & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim AppPath = System.Windows.Forms.Application.StartupPath & "\Error.log"
             System.IO.File.AppendAllText(AppPath, Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbNewLine)
