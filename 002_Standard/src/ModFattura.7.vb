@@ -300,14 +300,15 @@ errore:
             sSQL = "SELECT CampoA1,Note1 FROM Table03 WHERE Codice='" & IDfattura & "'"
             objCommandq = New OleDbCommand(sSQL, objConnection)
             objReaderq = objCommandq.ExecuteReader()
-            objReaderq.Read()
+            If objReaderq.Read() Then
 
-            ComboBox6.Visible = True
-            TextBox13.Visible = True
+                ComboBox6.Visible = True
+                TextBox13.Visible = True
 
-            TextBox13.Text = objReaderq.Item(1).ToString
-            ComboBox6.Text = objReaderq.Item(0).ToString
+                TextBox13.Text = objReaderq.Item(1).ToString
+                ComboBox6.Text = objReaderq.Item(0).ToString
 
+            End If
             objReaderq.Close()
 
         End If
