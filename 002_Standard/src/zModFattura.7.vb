@@ -254,11 +254,12 @@ ERRORE:
             sql = "SELECT CampoA1,Note1 FROM Table03 WHERE Codice='" & ARISCA & "'"
             objCommandaltoc = New MySqlCommand(sql, objConnection)
             objReaderaltoc = objCommandaltoc.ExecuteReader
-            objReaderaltoc.Read()
-            ComboBox6.Visible = True
-            TextBox13.Visible = True
-            TextBox13.Text = objReaderaltoc(1).ToString
-            ComboBox6.Text = objReaderaltoc(0).ToString
+            If objReaderaltoc.Read() Then
+                ComboBox6.Visible = True
+                TextBox13.Visible = True
+                TextBox13.Text = objReaderaltoc(1).ToString
+                ComboBox6.Text = objReaderaltoc(0).ToString
+            End If
             objReaderaltoc.Close()
         End If
         If objConnection.State = ConnectionState.Closed Then
