@@ -131,11 +131,12 @@ Partial Public Class VisualFattura
             strsql = "SELECT CampoA1,Note1 FROM Table03 WHERE Codice='" & İDF & "'"
             rs1 = New OleDbCommand(strsql, objConnection)
             rs2 = rs1.ExecuteReader()
-            rs2.Read()
-            ComboBox6.Visible = True
-            TextBox13.Visible = True
-            TextBox13.Text = rs2.Item(1).ToString
-            ComboBox6.Text = rs2.Item(0).ToString
+            If rs2.Read() Then
+                ComboBox6.Visible = True
+                TextBox13.Visible = True
+                TextBox13.Text = rs2.Item(1).ToString
+                ComboBox6.Text = rs2.Item(0).ToString
+            End If
             rs2.Close()
 
 
