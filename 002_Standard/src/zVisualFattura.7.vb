@@ -193,11 +193,12 @@ errorHandler:
             Dim cmd9 As New MySqlCommand(strSQL, objConnection)
             Dim rec9 As MySqlDataReader
             rec9 = cmd9.ExecuteReader
-            rec9.Read()
-            ComboBox6.Visible = True
-            TextBox13.Visible = True
-            TextBox13.Text = rec9.Item(1).ToString
-            ComboBox6.Text = rec9.Item(0).ToString
+            If rec9.Read() Then
+                ComboBox6.Visible = True
+                TextBox13.Visible = True
+                TextBox13.Text = rec9.Item(1).ToString
+                ComboBox6.Text = rec9.Item(0).ToString
+            End If
             rec9.Close()
         End If
         If objConnection.State = ConnectionState.Closed Then
