@@ -333,7 +333,7 @@ Partial Public Class zDelFattura
                     ' This keeps the text up to one digit after the comma, so 12,5 gives "12,5". A
                     ' value of 12,5 then gets "0" added and prints as "12,50"; a value with no
                     ' comma gets ",00".
-                    tI4 = I4.ToString.Substring(0, I4.ToString.IndexOf(",") + 2)
+                    tI4 = Mid(I4, 1, InStr(I4 & ",", ",") + 1)
                     If UBound(Split(I4, ",")) = 1 Then
                         If tI4.LastIndexOf(",") = tI4.Length - 2 Then
                             x = 10
@@ -356,7 +356,7 @@ Partial Public Class zDelFattura
                     ' text.
                     I = "0,00"
                     e.Graphics.DrawString(I & ",00", Fnt1, Brushes.Black, 300 - (Int(I.ToString.Length) * 5) + x, 873)
-                    tI5 = I5.ToString.Substring(0, I5.ToString.IndexOf(",") + 2)
+                    tI5 = Mid(I5, 1, InStr(I5 & ",", ",") + 1)
                     If UBound(Split(I5, ",")) = 1 Then
                         If tI5.LastIndexOf(",") = tI5.Length - 2 Then
                             x = 10
@@ -376,7 +376,7 @@ Partial Public Class zDelFattura
                     'imposta la variabile I di SGRUI
                     I2 = (I5 - iva2p) / 100 * FIVA2
                     I2 = Math.Round(I2, 2, MidpointRounding.AwayFromZero)
-                    tI2 = I2.ToString.Substring(0, I2.ToString.IndexOf(",") + 2)
+                    tI2 = Mid(I2, 1, InStr(I2 & ",", ",") + 1)
                     If UBound(Split(I2, ",")) = 1 Then
                         If tI2.LastIndexOf(",") = tI2.Length - 2 Then
                             x = 10
@@ -393,7 +393,7 @@ Partial Public Class zDelFattura
                     End If
                     e.Graphics.DrawString(I2 & y, Fnt1, Brushes.Black, 300 - (Int(tI2.ToString.Length) * 5) + x, 895)
                     '------------------------------------------------------------------------------------------------
-                    tI10 = I10.ToString.Substring(0, I10.ToString.IndexOf(",") + 2)
+                    tI10 = Mid(I10, 1, InStr(I10 & ",", ",") + 1)
                     If UBound(Split(I10, ",")) = 1 Then
                         If tI10.LastIndexOf(",") = tI10.Length - 2 Then
                             x = 10
@@ -412,7 +412,7 @@ Partial Public Class zDelFattura
                     e.Graphics.DrawString(I10 & y, Fnt1, Brushes.Black, 210 - (Int(tI10.ToString.Length) * 5) + x, 917)
                     I6 = (I10 - iva3p) / 100 * FIVA3
                     I6 = Math.Round(I6, 2, MidpointRounding.AwayFromZero)
-                    tI6 = I6.ToString.Substring(0, I6.ToString.IndexOf(",") + 2)
+                    tI6 = Mid(I6, 1, InStr(I6 & ",", ",") + 1)
                     If UBound(Split(I6, ",")) = 1 Then
                         If tI6.LastIndexOf(",") = tI6.Length - 2 Then
                             x = 10
@@ -429,7 +429,7 @@ Partial Public Class zDelFattura
                     End If
                     e.Graphics.DrawString(I6 & y, Fnt1, Brushes.Black, 300 - (Int(tI6.ToString.Length) * 5) + x, 917)
                     '--------------------------------------------------------------------------------------------------
-                    tI20 = I20.ToString.Substring(0, I20.ToString.IndexOf(",") + 2)
+                    tI20 = Mid(I20, 1, InStr(I20 & ",", ",") + 1)
                     If UBound(Split(tI20, ",")) = 1 Then
                         If tI20.LastIndexOf(",") = tI20.Length - 2 Then
                             x = 10
@@ -448,7 +448,7 @@ Partial Public Class zDelFattura
                     e.Graphics.DrawString(I20 & y, Fnt1, Brushes.Black, 210 - (Int(tI20.ToString.Length) * 5) + x, 939)
                     I33 = (I20 - iva4p) / 100 * FIVA4
                     I33 = Math.Round(I33, 2, MidpointRounding.AwayFromZero)
-                    tI33 = I33.ToString.Substring(0, I33.ToString.IndexOf(",") + 2)
+                    tI33 = Mid(I33, 1, InStr(I33 & ",", ",") + 1)
                     If UBound(Split(I33, ",")) = 1 Then
                         If tI33.LastIndexOf(",") = tI33.Length - 2 Then
                             x = 10
@@ -468,7 +468,7 @@ Partial Public Class zDelFattura
             Next ir
             ' This replaces the all-rows sum from 282 with the four per-rate sums only.
             i3 = iva1p + iva2p + iva3p + iva4p
-            Dim bdu3 As String = i3.ToString.Substring(0, i3.ToString.IndexOf(",") + 2)
+            Dim bdu3 As String = Mid(i3, 1, InStr(i3 & ",", ",") + 1)
             If UBound(Split(i3, ",")) = 1 Then
                 If bdu3.LastIndexOf(",") = bdu3.Length - 2 Then
                     x = 10
@@ -486,7 +486,7 @@ Partial Public Class zDelFattura
             e.Graphics.DrawString(i3 & y, Fnt1, Brushes.Black, 250 - (Int(bdu3.ToString.Length) * 5) + x, 807)
 
             Dim imponibile1 As Object = (I4 + I5 + I10 + I20)
-            ts = imponibile1.ToString.Substring(0, imponibile1.ToString.IndexOf(",") + 2)
+            ts = Mid(imponibile1, 1, InStr(imponibile1 & ",", ",") + 1)
             If UBound(Split(imponibile1, ",")) = 1 Then
                 If ts.LastIndexOf(",") = ts.Length - 2 Then
                     x = 10
@@ -508,7 +508,7 @@ Partial Public Class zDelFattura
             ' = 965.
             Dim Totfattdafatt As Double = (imponibile1 - i3 + If(TextBox15.Text = "", 0, TextBox15.Text * 1) + If(TextBox16.Text = "", 0, TextBox16.Text * 1) + If(TextBox17.Text = "", 0, TextBox17.Text * 1))
 
-            Tx = Totfattdafatt.ToString.Substring(0, Totfattdafatt.ToString.IndexOf(",") + 2)
+            Tx = Mid(Totfattdafatt, 1, InStr(Totfattdafatt & ",", ",") + 1)
             If UBound(Split(Totfattdafatt, ",")) = 1 Then
                 If Tx.LastIndexOf(",") = Tx.Length - 2 Then
                     x = 10
@@ -527,7 +527,7 @@ Partial Public Class zDelFattura
 
             Dim iva100 As Double = (I + I2 + I6 + I33)
             ''''''''''''''''''''''''
-            Dim bdu As String = iva100.ToString.Substring(0, iva100.ToString.IndexOf(",") + 2)
+            Dim bdu As String = Mid(iva100, 1, InStr(iva100 & ",", ",") + 1)
             If UBound(Split(iva100, ",")) = 1 Then
                 If bdu.LastIndexOf(",") = bdu.Length - 2 Then
                     x = 10
@@ -659,6 +659,12 @@ Gestione:
             ' for statements that carry a line-number label.
             File.AppendAllText(path, Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & _
                        " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
+            STARTC = 0
+            ENDC = 0
+            NumPagParziale = 1
+            RIGHEfatte = 0
+            RigaI = 0
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
         End If
         Fnt.Dispose()
         Fnt1.Dispose()
