@@ -9,6 +9,7 @@ Partial Public Class zDelFattura
     Dim FIVA2 As Integer
     Dim FIVA3 As Integer
     Dim FIVA4 As Integer
+    Dim fatturaNonEliminata As Boolean
 
     Friend WithEvents ComboBox10 As System.Windows.Forms.ComboBox
     Friend WithEvents TextBox23 As System.Windows.Forms.TextBox
@@ -240,9 +241,10 @@ errHandler:
         Select Case MsgBox("Eliminare la Fattura N°" + ComboBox7.Text + " dell'anno " + ComboBox1.Text + " ?", MsgBoxStyle.YesNo)
             Case MsgBoxResult.Yes
 
-                ' eliminafattura handles its own errors and returns normally, so the steps below
-                ' run whether or not the deletion succeeded.
+                ' eliminafattura handles its own errors and returns normally; the steps below
+                ' run only when the deletion did not fail.
                 Call eliminafattura()
+                If fatturaNonEliminata Then Exit Sub
                 ' When TextBoxFOL on Principale is not 0, the deletion is sent online and the form
                 ' closes. Online invoices are unlocked only while neither ModFattura nor
                 ' InsFattura is open.
@@ -280,6 +282,7 @@ errHandler:
     ''' </summary>
     Private Sub eliminafattura()
 
+        fatturaNonEliminata = False
         On Error GoTo errHandler
         Dim sSQL As String
         Dim osqlCommand As MySqlCommand
@@ -392,6 +395,8 @@ errHandler:
 
 errHandler:
         If Err.Number Then
+            fatturaNonEliminata = True
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             'Write Error to Log File
             Dim path As String = Application.StartupPath & "\" + "Error.log"
