@@ -256,6 +256,7 @@ Partial Public Class zDelFattura
 ' real error.
 Gestione:
         If Err.Number <> 0 Then
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             ' Str puts a leading space before a positive number, which supplies the gap after
             ' "Unexpected error".
             Call MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbNewLine & "Contattare il Fornitore del Software per segnalare l'errore.")
@@ -309,6 +310,7 @@ Gestione:
         End If
 Gestione:
         If Err.Number <> 0 Then
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             Call MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbNewLine & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim myFile As String = Application.StartupPath & "\Error.log"
             IO.File.AppendAllText(myFile,
