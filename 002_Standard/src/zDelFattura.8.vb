@@ -295,9 +295,9 @@ Partial Public Class zDelFattura
                 ' page. The sums then cover rows 0 to ENDC-1, which on the last page is every row.
                 If i = ENDC - 1 Then
                     ' Keeps the text up to one digit after the comma, and its length sets the x
-                    ' offset. For example 123,45 becomes "123,4". With no comma IndexOf returns
-                    ' -1, so only the first character is kept.
-                    Dim PrezzoStringaCorretta As String = Iva1.ToString.Substring(0, Iva1.ToString.IndexOf(",") + 2)
+                    ' offset. For example 123,45 becomes "123,4". With no comma the whole text is
+                    ' kept.
+                    Dim PrezzoStringaCorretta As String = Mid(Iva1, 1, InStr(Iva1 & ",", ",") + 1)
                     If UBound(Split(Iva1, ",")) = 1 Then
                         If PrezzoStringaCorretta.LastIndexOf(",") = PrezzoStringaCorretta.Length - 2 Then
                             VirgolaS = 10
@@ -322,7 +322,7 @@ Partial Public Class zDelFattura
                     ' the current culture, and that zero is also the first term of the total tax.
                     Sconto1Prezzo = "0,00"
                     e.Graphics.DrawString(Sconto1Prezzo & ",00", New11, Brushes.Black, 300 - (Int(Sconto1Prezzo.ToString.Length) * 5) + VirgolaS, 873)
-                    Dim PrezzoStringaCorretta1 As String = Iva2.ToString.Substring(0, Iva2.ToString.IndexOf(",") + 2)
+                    Dim PrezzoStringaCorretta1 As String = Mid(Iva2, 1, InStr(Iva2 & ",", ",") + 1)
                     If UBound(Split(Iva2, ",")) = 1 Then
                         If PrezzoStringaCorretta1.LastIndexOf(",") = PrezzoStringaCorretta1.Length - 2 Then
                             VirgolaS = 10
@@ -346,7 +346,7 @@ Partial Public Class zDelFattura
                     ' rounded to cents with halves going away from zero. For example (100 - 0) /
                     ' 100 * 22 gives 22.
                     Sconto1 = Math.Round(Sconto1, 2, MidpointRounding.AwayFromZero)
-                    Dim Sconto1S As String = Sconto1.ToString.Substring(0, Sconto1.ToString.IndexOf(",") + 2)
+                    Dim Sconto1S As String = Mid(Sconto1, 1, InStr(Sconto1 & ",", ",") + 1)
                     If UBound(Split(Sconto1, ",")) = 1 Then
                         If Sconto1S.LastIndexOf(",") = Sconto1S.Length - 2 Then
                             VirgolaS = 10
@@ -366,7 +366,7 @@ Partial Public Class zDelFattura
 
                     'terza iva
 
-                    Dim PrezzoStringaCorretta3 As String = Iva3.ToString.Substring(0, Iva3.ToString.IndexOf(",") + 2)
+                    Dim PrezzoStringaCorretta3 As String = Mid(Iva3, 1, InStr(Iva3 & ",", ",") + 1)
                     If UBound(Split(Iva3, ",")) = 1 Then
                         If PrezzoStringaCorretta3.LastIndexOf(",") = PrezzoStringaCorretta3.Length - 2 Then
                             VirgolaS = 10
@@ -387,7 +387,7 @@ Partial Public Class zDelFattura
                     'sconto
                     Sconto2 = (Iva3 - TotaleIvaSconto4T) / 100 * FIVA3
                     Sconto2 = Math.Round(Sconto2, 2, MidpointRounding.AwayFromZero)
-                    Dim Sconto2S As String = Sconto2.ToString.Substring(0, Sconto2.ToString.IndexOf(",") + 2)
+                    Dim Sconto2S As String = Mid(Sconto2, 1, InStr(Sconto2 & ",", ",") + 1)
                     If UBound(Split(Sconto2, ",")) = 1 Then
                         If Sconto2S.LastIndexOf(",") = Sconto2S.Length - 2 Then
                             VirgolaS = 10
@@ -405,7 +405,7 @@ Partial Public Class zDelFattura
                     End If
                     e.Graphics.DrawString(Sconto2 & VirgolaS1, New11, Brushes.Black, 300 - (Int(Sconto2S.ToString.Length) * 5) + VirgolaS, 917)
                     'quarta iva
-                    Dim PrezzoStringaCorretta4 As String = Iva4.ToString.Substring(0, Iva4.ToString.IndexOf(",") + 2)
+                    Dim PrezzoStringaCorretta4 As String = Mid(Iva4, 1, InStr(Iva4 & ",", ",") + 1)
                     If UBound(Split(PrezzoStringaCorretta4, ",")) = 1 Then
                         If PrezzoStringaCorretta4.LastIndexOf(",") = PrezzoStringaCorretta4.Length - 2 Then
                             VirgolaS = 10
@@ -426,7 +426,7 @@ Partial Public Class zDelFattura
                     'sconto
                     Sconto3 = (Iva4 - TotaleIvaSconto3T) / 100 * FIVA4
                     Sconto3 = Math.Round(Sconto3, 2, MidpointRounding.AwayFromZero)
-                    Dim Sconto3S As String = Sconto3.ToString.Substring(0, Sconto3.ToString.IndexOf(",") + 2)
+                    Dim Sconto3S As String = Mid(Sconto3, 1, InStr(Sconto3 & ",", ",") + 1)
                     If UBound(Split(Sconto3, ",")) = 1 Then
                         If Sconto3S.LastIndexOf(",") = Sconto3S.Length - 2 Then
                             VirgolaS = 10
@@ -450,7 +450,7 @@ Partial Public Class zDelFattura
             ' This total is rebuilt from the four per-rate sums of cell 7, which replaces the
             ' running total from the loop. Rows with an unmatched rate therefore drop out of it.
             TotaleIvaSconto = TotaleIvaSconto5 + TotaleIvaSconto5T + TotaleIvaSconto4T + TotaleIvaSconto3T
-            Dim TotaleIvaSconto6 As String = TotaleIvaSconto.ToString.Substring(0, TotaleIvaSconto.ToString.IndexOf(",") + 2)
+            Dim TotaleIvaSconto6 As String = Mid(TotaleIvaSconto, 1, InStr(TotaleIvaSconto & ",", ",") + 1)
             If UBound(Split(TotaleIvaSconto, ",")) = 1 Then
                 If TotaleIvaSconto6.LastIndexOf(",") = TotaleIvaSconto6.Length - 2 Then
                     VirgolaS = 10
@@ -472,7 +472,7 @@ Partial Public Class zDelFattura
 
             'Prezzo Lordo il totale qua potrebbe essere errato non ho il prezzo lordo a questo punto
             Dim Totale As Object = Iva1 + Iva2 + Iva3 + Iva4
-            Dim Totale1 As String = Totale.ToString.Substring(0, Totale.ToString.IndexOf(",") + 2)
+            Dim Totale1 As String = Mid(Totale, 1, InStr(Totale & ",", ",") + 1)
             If UBound(Split(Totale, ",")) = 1 Then
                 If Totale1.LastIndexOf(",") = Totale1.Length - 2 Then
                     VirgolaS = 10
@@ -497,7 +497,7 @@ Partial Public Class zDelFattura
             ' empty box counts as 0; a non-numeric box raises an error and jumps to L0, so the
             ' totals are not finished.
             TotaleCompleto = Totale - TotaleIvaSconto + If(TextBox15.Text = "", 0, CDbl(TextBox15.Text * 1.0)) + If(TextBox16.Text = "", 0, CDbl(TextBox16.Text * 1.0)) + If(TextBox17.Text = "", 0, CDbl(TextBox17.Text * 1.0))
-            Dim TotaleStringaCorretta As String = TotaleCompleto.ToString.Substring(0, TotaleCompleto.ToString.IndexOf(",") + 2)
+            Dim TotaleStringaCorretta As String = Mid(TotaleCompleto, 1, InStr(TotaleCompleto & ",", ",") + 1)
             If UBound(Split(TotaleCompleto, ",")) = 1 Then
                 If TotaleStringaCorretta.LastIndexOf(",") = TotaleStringaCorretta.Length - 2 Then
                     VirgolaS = 10
@@ -518,7 +518,7 @@ Partial Public Class zDelFattura
 
             'Totale Imposta
             Dim ImportoIva As Double = Sconto1Prezzo + Sconto1 + Sconto2 + Sconto3
-            Dim ImportoIva2 As String = ImportoIva.ToString.Substring(0, ImportoIva.ToString.IndexOf(",") + 2)
+            Dim ImportoIva2 As String = Mid(ImportoIva, 1, InStr(ImportoIva & ",", ",") + 1)
             If UBound(Split(ImportoIva, ",")) = 1 Then
                 If ImportoIva2.LastIndexOf(",") = ImportoIva2.Length - 2 Then
                     VirgolaS = 10
