@@ -91,9 +91,9 @@ Partial Public Class DelFattura
         rsp15.Close()
 
 
-        ' From here on, any error jumps to UsciciD. The rest of the page, the counter updates and
-        ' closing the connection are then skipped. HasMorePages keeps its default of False, so
-        ' printing stops.
+        ' From here on, any error jumps to UsciciD, which resets the page counters. The rest of the
+        ' page and closing the connection are then skipped. HasMorePages keeps its default of
+        ' False, so printing stops.
         On Error GoTo UsciciD
 
 
@@ -306,7 +306,7 @@ Partial Public Class DelFattura
                     ' When the total has a comma, strUni keeps the digits up to the comma plus one
                     ' decimal digit. Example: 12,5 gives "12,5", and a "0" is appended so it
                     ' prints as 12,50.
-                    strUni = Tot1.ToString.Substring(0, Tot1.ToString.IndexOf(",") + 2)
+                    strUni = Mid(Tot1, 1, InStr(Tot1 & ",", ",") + 1)
                     If UBound(Split(Tot1, ",")) = 1 Then
                         If strUni.LastIndexOf(",") = strUni.Length - 2 Then
                             pluslmarg = 10
@@ -327,7 +327,7 @@ Partial Public Class DelFattura
                     Iva1 = "0,00"
                     e.Graphics.DrawString(Iva1 & ",00", stampafont1, Brushes.Black, 300 - Int(Iva1.ToString.Length) * 5 + pluslmarg, 873)
                     'Imponibile
-                    strUni2 = Tot2.ToString.Substring(0, Tot2.ToString.IndexOf(",") + 2)
+                    strUni2 = Mid(Tot2, 1, InStr(Tot2 & ",", ",") + 1)
                     If UBound(Split(Tot2, ",")) = 1 Then
                         If strUni2.LastIndexOf(",") = strUni2.Length - 2 Then
                             pluslmarg = 10
@@ -349,7 +349,7 @@ Partial Public Class DelFattura
                     ' TotIva2 = 22, rate 22 gives 100 / 100 * 22 = 22,00.
                     Iva2 = (Tot2 - TotIva2) / 100 * FIVA2
                     Iva2 = Math.Round(Iva2, 2, MidpointRounding.AwayFromZero)
-                    stringaIva2 = Iva2.ToString.Substring(0, Iva2.ToString.IndexOf(",") + 2)
+                    stringaIva2 = Mid(Iva2, 1, InStr(Iva2 & ",", ",") + 1)
                     If UBound(Split(Iva2, ",")) = 1 Then
                         If stringaIva2.LastIndexOf(",") = stringaIva2.Length - 2 Then
                             pluslmarg = 10
@@ -366,7 +366,7 @@ Partial Public Class DelFattura
                     End If
                     e.Graphics.DrawString(Iva2 & Testo, stampafont1, Brushes.Black, 300 - Int(stringaIva2.ToString.Length) * 5 + pluslmarg, 895)
                     'IMPONIBILE
-                    stringa1 = Tot3.ToString.Substring(0, Tot3.ToString.IndexOf(",") + 2)
+                    stringa1 = Mid(Tot3, 1, InStr(Tot3 & ",", ",") + 1)
                     If UBound(Split(Tot3, ",")) = 1 Then
                         If stringa1.LastIndexOf(",") = stringa1.Length - 2 Then
                             pluslmarg = 10
@@ -385,7 +385,7 @@ Partial Public Class DelFattura
                     e.Graphics.DrawString(Tot3 & Testo, stampafont1, Brushes.Black, 210 - Int(stringa1.ToString.Length) * 5 + pluslmarg, 917)
                     Iva3 = (Tot3 - TotIva3) / 100 * FIVA3
                     Iva3 = Math.Round(Iva3, 2, MidpointRounding.AwayFromZero)
-                    stringaIva3 = Iva3.ToString.Substring(0, Iva3.ToString.IndexOf(",") + 2)
+                    stringaIva3 = Mid(Iva3, 1, InStr(Iva3 & ",", ",") + 1)
                     If UBound(Split(Iva3, ",")) = 1 Then
                         If stringaIva3.LastIndexOf(",") = stringaIva3.Length - 2 Then
                             pluslmarg = 10
@@ -403,7 +403,7 @@ Partial Public Class DelFattura
                     e.Graphics.DrawString(Iva3 & Testo, stampafont1, Brushes.Black, 300 - Int(stringaIva3.ToString.Length) * 5 + pluslmarg, 917)
 
                     'IMPONIBILE
-                    stringa2 = Tot4.ToString.Substring(0, Tot4.ToString.IndexOf(",") + 2)
+                    stringa2 = Mid(Tot4, 1, InStr(Tot4 & ",", ",") + 1)
                     If UBound(Split(stringa2, ",")) = 1 Then
                         If stringa2.LastIndexOf(",") = stringa2.Length - 2 Then
                             pluslmarg = 10
@@ -422,7 +422,7 @@ Partial Public Class DelFattura
                     e.Graphics.DrawString(Tot4 & Testo, stampafont1, Brushes.Black, 210 - Int(stringa2.ToString.Length) * 5 + pluslmarg, 939)
                     Iva4 = (Tot4 - TotIva4) / 100 * FIVA4
                     Iva4 = Math.Round(Iva4, 2, MidpointRounding.AwayFromZero)
-                    stringaIva4 = Iva4.ToString.Substring(0, Iva4.ToString.IndexOf(",") + 2)
+                    stringaIva4 = Mid(Iva4, 1, InStr(Iva4 & ",", ",") + 1)
                     If UBound(Split(Iva4, ",")) = 1 Then
                         If stringaIva4.LastIndexOf(",") = stringaIva4.Length - 2 Then
                             pluslmarg = 10
@@ -443,7 +443,7 @@ Partial Public Class DelFattura
             '----------------Totale Imponibile e IVA
             TotIva = TotIva1 + TotIva2 + TotIva3 + TotIva4
             Dim UniIva As String
-            UniIva = TotIva.ToString.Substring(0, TotIva.ToString.IndexOf(",") + 2)
+            UniIva = Mid(TotIva, 1, InStr(TotIva & ",", ",") + 1)
             If UBound(Split(TotIva, ",")) = 1 Then
                 If UniIva.LastIndexOf(",") = UniIva.Length - 2 Then
                     pluslmarg = 10
@@ -462,7 +462,7 @@ Partial Public Class DelFattura
             '----------------TOtale TOMESPA-------------------'
             Dim uni As Object
             uni = (Tot1 + Tot2 + Tot3 + Tot4)
-            StringaNC = uni.ToString.Substring(0, uni.ToString.IndexOf(",") + 2)
+            StringaNC = Mid(uni, 1, InStr(uni & ",", ",") + 1)
             If UBound(Split(uni, ",")) = 1 Then
                 If StringaNC.LastIndexOf(",") = StringaNC.Length - 2 Then
                     pluslmarg = 10
@@ -481,7 +481,7 @@ Partial Public Class DelFattura
             ' Multiplying each text box by 1 converts its text to a number using the current
             ' culture. Text that is not numeric raises an error and goes to the log handler.
             TOTFATT = (uni - TotIva) + If(TextBox15.Text = "", 0, TextBox15.Text * 1) + If(TextBox16.Text = "", 0, TextBox16.Text * 1) + If(TextBox17.Text = "", 0, TextBox17.Text * 1)
-            StringaTF = TOTFATT.ToString.Substring(0, TOTFATT.ToString.IndexOf(",") + 2)
+            StringaTF = Mid(TOTFATT, 1, InStr(TOTFATT & ",", ",") + 1)
             If UBound(Split(TOTFATT, ",")) = 1 Then
                 If StringaTF.LastIndexOf(",") = StringaTF.Length - 2 Then
                     pluslmarg = 10
@@ -499,7 +499,7 @@ Partial Public Class DelFattura
             e.Graphics.DrawString(TOTFATT & Testo, stampafont1, Brushes.Black, 700 - Int(TOTFATT.ToString.Length) * 5 + pluslmarg, 807)
             '-------------------TOTALE IVA-------------------'
             Dim uniIVAT As Double = Iva1 + Iva2 + Iva3 + Iva4
-            Dim GranIva As String = uniIVAT.ToString.Substring(0, uniIVAT.ToString.IndexOf(",") + 2)
+            Dim GranIva As String = Mid(uniIVAT, 1, InStr(uniIVAT & ",", ",") + 1)
             If UBound(Split(uniIVAT, ",")) = 1 Then
                 If GranIva.LastIndexOf(",") = GranIva.Length - 2 Then
                     pluslmarg = 10
@@ -608,6 +608,11 @@ Partial Public Class DelFattura
         Exit Sub
 UsciciD:
         If Err.Number <> 0 Then
+            STARTC = 0
+            ENDC = 0
+            NumPagParziale = 1
+            RIGHEfatte = 0
+            RigaI = 0
             stampafont.Dispose()
             stampafont1.Dispose()
             stampafont2.Dispose()
