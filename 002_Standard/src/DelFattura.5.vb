@@ -11,6 +11,7 @@ Partial Public Class DelFattura
     Dim FIVA2 As Integer
     Dim FIVA3 As Integer
     Dim FIVA4 As Integer
+    Dim fatturaNonEliminata As Boolean
 
     Friend WithEvents ComboBox9 As System.Windows.Forms.ComboBox
     Friend WithEvents ComboBox8 As System.Windows.Forms.ComboBox
@@ -305,6 +306,7 @@ ErrorHandler:  ' Error-handling routine.
     Private Sub Button6_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button6.Click
         If (MsgBox("Eliminare la Fattura N°" & ComboBox7.Text & " dell'anno " & ComboBox1.Text & " ?", MsgBoxStyle.YesNo)) = MsgBoxResult.Yes Then
             eliminafattura()
+            If fatturaNonEliminata Then Exit Sub
             ' TextBoxFOL is compared as a number. Any value other than 0 sends the change online
             ' and then closes this form instead of reloading the invoice list.
             If Principale.TextBoxFOL.Text <> 0 Then UpFatturaOnLine()
@@ -325,6 +327,7 @@ ErrorHandler:  ' Error-handling routine.
     End Sub
 
     Private Sub eliminafattura()
+        fatturaNonEliminata = False
         On Error GoTo ErrorHandler
 
         Dim datacorrente As Date
@@ -456,6 +459,7 @@ ErrorHandler:  ' Error-handling routine.
 
 ErrorHandler:  ' Error-handling routine.
 
+        fatturaNonEliminata = True
         MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
         Dim path As String = System.Windows.Forms.Application.StartupPath & "\Error.log"
         Dim errore(17) As String
