@@ -312,11 +312,12 @@ err_:
             cmd1 = "SELECT CampoA1,Note1 FROM Table03 WHERE Codice='" & int3 & "'"
             objCommand5 = New OleDb.OleDbCommand(cmd1, objConnection)
             objDataReader5 = objCommand5.ExecuteReader()
-            objDataReader5.Read()
-            ComboBox6.Visible = True
-            TextBox13.Visible = True
-            TextBox13.Text = objDataReader5(1).ToString
-            ComboBox6.Text = objDataReader5(0).ToString
+            If objDataReader5.Read() Then
+                ComboBox6.Visible = True
+                TextBox13.Visible = True
+                TextBox13.Text = objDataReader5(1).ToString
+                ComboBox6.Text = objDataReader5(0).ToString
+            End If
             objDataReader5.Close()
         End If
 
