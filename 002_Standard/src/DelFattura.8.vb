@@ -367,8 +367,8 @@ Partial Public Class DelFattura
 
                     ' The cut keeps the integer part plus the first decimal, and is used only to
                     ' measure width for alignment: 1234,56 gives "1234,5". Without a comma,
-                    ' IndexOf is -1 and only the first character is kept.
-                    Imposta1toStamp = ImponIva1.ToString().Substring(0, ImponIva1.ToString().IndexOf(",") + 2)
+                    ' the whole text is kept.
+                    Imposta1toStamp = Mid(ImponIva1, 1, InStr(ImponIva1 & ",", ",") + 1)
 
                     '----------------------------------------------------------------
                     ' aggiustamento migliaia --> sistema i prezzi unitari troppo lunghi per il modulo
@@ -396,7 +396,7 @@ Partial Public Class DelFattura
                     Imposta1 = "0,00"
                     e.Graphics.DrawString(Imposta1 & ",00", Font10, Brushes.Black, 300 - CInt(Imposta1.ToString().Length) * 5 + X, 873)
 
-                    Imposta2toStamp = ImponIva2.ToString().Substring(0, ImponIva2.ToString().IndexOf(",") + 2)
+                    Imposta2toStamp = Mid(ImponIva2, 1, InStr(ImponIva2 & ",", ",") + 1)
 
                     '----------------------------------------------------------------
                     ' aggiustamento migliaia --> sistema i prezzi unitari troppo lunghi per il modulo
@@ -426,7 +426,7 @@ Partial Public Class DelFattura
                     Imposta2 = Round(Imposta2, 2, MidpointRounding.AwayFromZero)
                     '-------------------------
 
-                    Imposta2toStamp = Imposta2.ToString().Substring(0, Imposta2.ToString().IndexOf(",") + 2)
+                    Imposta2toStamp = Mid(Imposta2, 1, InStr(Imposta2 & ",", ",") + 1)
 
                     '----------------------------------------------------------------
                     ' aggiustamento migliaia --> sistema i prezzi unitari troppo lunghi per il modulo
@@ -447,7 +447,7 @@ Partial Public Class DelFattura
 
                     e.Graphics.DrawString(Imposta2 & Y, Font10, Brushes.Black, 300 - CInt(Imposta2toStamp.ToString().Length) * 5 + X, 895)
 
-                    Imposta3toStamp = ImponIva3.ToString().Substring(0, ImponIva3.ToString().IndexOf(",") + 2)
+                    Imposta3toStamp = Mid(ImponIva3, 1, InStr(ImponIva3 & ",", ",") + 1)
 
                     '----------------------------------------------------------------
                     ' aggiustamento migliaia --> sistema i prezzi unitari troppo lunghi per il modulo
@@ -472,7 +472,7 @@ Partial Public Class DelFattura
                     '------------------------------------
                     Imposta3 = Round(Imposta3, 2, MidpointRounding.AwayFromZero)
                     '------------------------------------
-                    Imposta3toStamp = Imposta3.ToString().Substring(0, Imposta3.ToString().IndexOf(",") + 2)
+                    Imposta3toStamp = Mid(Imposta3, 1, InStr(Imposta3 & ",", ",") + 1)
 
                     '----------------------------------------------------------------
                     ' aggiustamento migliaia --> sistema i prezzi unitari troppo lunghi per il modulo
@@ -493,7 +493,7 @@ Partial Public Class DelFattura
 
                     e.Graphics.DrawString(Imposta3 & Y, Font10, Brushes.Black, 300 - CInt(Imposta3toStamp.ToString().Length) * 5 + X, 917)
 
-                    Imposta4toStamp = ImponIva4.ToString().Substring(0, ImponIva4.ToString().IndexOf(",") + 2)
+                    Imposta4toStamp = Mid(ImponIva4, 1, InStr(ImponIva4 & ",", ",") + 1)
 
                     '----------------------------------------------------------------
                     ' aggiustamento migliaia --> sistema i prezzi unitari troppo lunghi per il modulo
@@ -518,7 +518,7 @@ Partial Public Class DelFattura
                     '---------------------------
                     Imposta4 = Round(Imposta4, 2, MidpointRounding.AwayFromZero)
                     '----------------------------
-                    Imposta4toStamp = Imposta4.ToString().Substring(0, Imposta4.ToString().IndexOf(",") + 2)
+                    Imposta4toStamp = Mid(Imposta4, 1, InStr(Imposta4 & ",", ",") + 1)
 
                     '----------------------------------------------------------------
                     ' aggiustamento migliaia --> sistema i prezzi unitari troppo lunghi per il modulo
@@ -549,7 +549,7 @@ Partial Public Class DelFattura
             TotaleImposte = Imposta1tot + Imposta2tot + Imposta3tot + Imposta4tot
 
 
-            TotImpos = TotaleImposte.ToString().Substring(0, TotaleImposte.ToString().IndexOf(",") + 2)
+            TotImpos = Mid(TotaleImposte, 1, InStr(TotaleImposte & ",", ",") + 1)
 
 
             '----------------------------------------------------------------
@@ -575,7 +575,7 @@ Partial Public Class DelFattura
             ' TotImponIva is an Object holding the Double sum of the four groups, drawn
             ' right-aligned on x 90.
             TotImponIva = ImponIva1 + ImponIva2 + ImponIva3 + ImponIva4
-            TotPagNoIva = TotImponIva.ToString().Substring(0, TotImponIva.ToString().IndexOf(",") + 2)
+            TotPagNoIva = Mid(TotImponIva, 1, InStr(TotImponIva & ",", ",") + 1)
             '----------------------------------------------------------------
             ' aggiustamento migliaia --> sistema i prezzi unitari troppo lunghi per il modulo
             If Split(TotImponIva, ",").GetUpperBound(0) = 1 Then
@@ -601,7 +601,7 @@ Partial Public Class DelFattura
             'spese imballo
             Dim TTotMerce As Double = ((TotImponIva - TotaleImposte) + If(TextBox15.Text = "", 0, CDbl(TextBox15.Text * 1)) + If(TextBox16.Text = "", 0, CDbl(TextBox16.Text * 1)) + If(TextBox17.Text = "", 0, CDbl(TextBox17.Text * 1)))
 
-            TotMerce = TTotMerce.ToString().Substring(0, TTotMerce.ToString().IndexOf(",") + 2)
+            TotMerce = Mid(TTotMerce, 1, InStr(TTotMerce & ",", ",") + 1)
 
             '----------------------------------------------------------------
             ' aggiustamento migliaia --> sistema i prezzi unitari troppo lunghi per il modulo
@@ -631,7 +631,7 @@ Partial Public Class DelFattura
             Dim TTotPagDaFAT As Double = Imposta1 + Imposta2 + Imposta3 + Imposta4
 
 
-            TotPagDaFAT = TTotPagDaFAT.ToString().Substring(0, TTotPagDaFAT.ToString().IndexOf(",") + 2)
+            TotPagDaFAT = Mid(TTotPagDaFAT, 1, InStr(TTotPagDaFAT & ",", ",") + 1)
             '----------------------------------------------------------------
             ' aggiustamento migliaia --> sistema i prezzi unitari troppo lunghi per il modulo
             If Split(TTotPagDaFAT, ",").GetUpperBound(0) = 1 Then
