@@ -94,6 +94,7 @@ Partial Public Class VisualOrdinazione
 ' Normal completion also falls through here. Err.Number is 0 then, so nothing is shown or logged.
 errore:
         If Err.Number <> 0 Then
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" + Err.Number.ToString() + " in Form " + Me.Name.ToString() + "" + Chr(13) + Chr(10) + "Contattare il Fornitore del Software per segnalare l'errore.")
             System.IO.File.AppendAllText(Application.StartupPath & "\Error.log", Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " + Me.Name.ToString() + " - Descrizione Tecnica: " & Err.Description + Chr(13) + Chr(10))
         End If
@@ -159,6 +160,7 @@ errore:
         If objConnection.State = ConnectionState.Open Then objConnection.Close()
 errore5:
         If Err.Number <> 0 Then
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" + Err.Number.ToString() + " in Form " + Me.Name.ToString() + "" + Chr(13) + Chr(10) + "Contattare il Fornitore del Software per segnalare l'errore.")
             System.IO.File.AppendAllText(Application.StartupPath & "\Error.log", Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " + Me.Name.ToString() + " - Descrizione Tecnica: " & Err.Description + Chr(13) + Chr(10))
         End If
