@@ -161,8 +161,8 @@ gestioneerrore:
                 ivaes = Dr1.Item(0).ToString
                 ComboBox6.Items.Add(ivaes)
             Next
-            Dr1.Close()
         End If
+        Dr1.Close()
         If objConnection.State = ConnectionState.Open Then
             objConnection.Close()
         End If
@@ -218,6 +218,7 @@ gestioneerrore:
         End If
 gestioneerrore:
         If Err.Number <> 0 Then
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" + Err.Number.ToString() + " in Form " + Me.Name.ToString() + vbCrLf + "Contattare il Fornitore del Software per segnalare l'errore.")
             IO.File.AppendAllText(System.Windows.Forms.Application.StartupPath + "\Error.log", Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " + Me.Name.ToString + " - Descrizione Tecnica: " & Err.Description & vbCrLf)
         Else
@@ -257,6 +258,7 @@ gestioneerrore:
         End If
 gestioneerrore:
         If Err.Number <> 0 Then
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" + Err.Number.ToString() + " in Form " + Me.Name.ToString() + vbCrLf + "Contattare il Fornitore del Software per segnalare l'errore.")
             IO.File.AppendAllText(System.Windows.Forms.Application.StartupPath + "\Error.log", Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " + Me.Name.ToString + " - Descrizione Tecnica: " & Err.Description & vbCrLf)
         Else
