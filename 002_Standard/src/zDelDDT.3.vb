@@ -469,6 +469,15 @@ ErronedatiDDT:
         ' Normal completion also falls through to this label, so the handler acts only when
         ' Err.Number is set.
         If Err.Number <> 0 Then
+            If reader IsNot Nothing Then reader.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
+            e.HasMorePages = False
+            STARTC = 0
+            ENDC = 0
+            NumPagParziale = 1
+            NumeroRighe = DataGridView1.Rows.Count
+            NumPagine = Int(1 + (DataGridView1.Rows.Count / 20 - 0.01))
+            RIGHEfatte = 0
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
 
             Dim LogPathName As String = Application.StartupPath & "\Error.log"
