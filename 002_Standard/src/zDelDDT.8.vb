@@ -157,8 +157,7 @@ Partial Public Class zDelDDT
             reader3.Close()
 
         End If
-        ' An error skips this close. The open calls only run on a Closed state, so an already open
-        ' connection is simply reused next time.
+        ' An error skips this close; the handler below closes the connection then.
         If objConnection.State = ConnectionState.Open Then
             objConnection.Close()
         End If
@@ -166,6 +165,7 @@ Partial Public Class zDelDDT
 ' logged.
 errore:
         If Err.Number <> 0 Then
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbNewLine & "Contattare il Fornitore del Software per segnalare l'errore.")
             System.IO.File.AppendAllText(Application.StartupPath & "\Error.log", Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl() & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbNewLine)
         Else
