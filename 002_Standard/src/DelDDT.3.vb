@@ -383,6 +383,15 @@ Partial Public Class DelDDT
 
 L0:
         If Err.Number <> 0 Then
+            If reader IsNot Nothing Then reader.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
+            e.HasMorePages = False
+            STARTC = 0
+            ENDC = 0
+            NumPagParziale = 1
+            NumeroRighe = DataGridView1.Rows.Count
+            NumPagine = Int(1 + ((DataGridView1.Rows.Count / 20) - 0.01))
+            RIGHEfatte = 0
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim Path As String
             ' Every error adds one line to Error.log in the application's startup folder.
