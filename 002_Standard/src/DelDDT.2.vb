@@ -144,6 +144,7 @@ errorelog:
             ' Int(1.99) = 1 page, 21 rows give Int(2.04) = 2.
             NumPagine = Int(1 + (((DataGridView1.Rows.Count) / 20) - 0.01))
         End If
+        If PrintPreviewDialog1 IsNot Nothing Then PrintPreviewDialog1.Dispose()
         PrintPreviewDialog1 = New PrintPreviewDialog
         PrintPreviewDialog1.Document = PrintDocument1
         ' An empty name keeps the printer already set on PrintDocument1.
@@ -151,6 +152,7 @@ errorelog:
             PrintPreviewDialog1.Document.PrinterSettings.PrinterName = Principale.TextBox8.Text
         End If
         PrintPreviewDialog1.ShowDialog()
+        PrintPreviewDialog1.Dispose()
 
     End Sub
 
