@@ -554,6 +554,10 @@ Partial Public Class VisualPreventivo
 L0:
 
         If Err.Number <> 0 Then
+            STARTC = 0
+            ENDC = 0
+            NumPagParziale = 1
+            RIGHEfatte = 0
             Dim mymsg As String
             mymsg = "Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore."
             MsgBox(mymsg)
