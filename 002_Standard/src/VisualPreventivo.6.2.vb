@@ -80,6 +80,7 @@ Partial Public Class VisualPreventivo
 ' errors include non-numeric combo text such as "Selezionare" failing CInt.
 ErrorHandler:
         If Err.Number <> 0 Then
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
 
             MsgBox("Unexpected error" & Err.Number.ToString() & " in Form " & Me.Name.ToString() & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
 
@@ -303,13 +304,13 @@ ErrorHandler:
         End If
 
 
-        ' The connection is closed only on the success path.
         If objConnection.State = ConnectionState.Open Then
             objConnection.Close()
         End If
 
 ErrorHandler:
         If Err.Number <> 0 Then
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString() & " in Form " & Me.Name.ToString() & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             ' Day, month, hour and minute are written without zero padding, and each entry is
             ' appended as one line to Error.log in the startup folder.
