@@ -159,7 +159,7 @@ Partial Public Class VisualPreventivo
         'CONTROLLO CHE IL SERVER SIA CHIUSO PER NON AVERE CONFLITTI
         If objConnection.State = ConnectionState.Open Then
             ' Closing here makes the next loader reopen the connection at its start. errorHandler
-            ' does not close it.
+            ' closes it too.
             objConnection.Close()
         End If
         'richiede il passaggio alle mie procedure di gestione errore
@@ -167,6 +167,7 @@ Partial Public Class VisualPreventivo
         Exit Sub
 
 errorHandler:
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
         MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
         'APRO IL FILE DI TESTO DI LOG
         Dim fileerrori As String = Application.StartupPath & "\Error.log"
@@ -406,6 +407,7 @@ errorHandler:
         Exit Sub
 
 errorHandler:
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
         MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
         'APRO IL FILE DI TESTO DI LOG
         Dim fileerrori As String = Application.StartupPath & "\Error.log"
