@@ -224,20 +224,20 @@ fineregola:
             If MsgBox("Eliminare la riga selezionata? " & vbCrLf & "Descrizione: " & DataGridView1.CurrentRow.Cells(2).Value, vbYesNo) = vbYes Then
                 Dim indice As Integer = 0
                 Dim iva As Integer
-                ' Only the texts "Esente", "4", "10" and "20" are recognised; any other rate
-                ' leaves indice at 0 and the amounts come off the first totals row.
+                ' The rate is matched against the four rates on Principale, as in aggiornatotali;
+                ' any other rate leaves indice at 0 and the amounts come off the first totals row.
                 Select Case DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(6).Value.ToString
-                    Case "Esente"
+                    Case Principale.IVA1.Text
                         indice = 0
                         iva = 0
-                    Case ("4")
+                    Case Principale.IVA2.Text
                         indice = 1
                         iva = 4
-                    Case ("10")
+                    Case Principale.IVA3.Text
                         indice = 2
                         iva = 10
 
-                    Case ("20")
+                    Case Principale.IVA4.Text
                         indice = 3
                         iva = 20
                 End Select
