@@ -192,21 +192,19 @@ Errore:
                 Dim indice, ividassuta As Integer
                 indice = 0
                 ividassuta = 0
-                ' These fixed labels must list the rates in the same row order as the Principale
-                ' rates used in aggiornatotali, or the subtraction hits a different row than the
-                ' addition did. The value 0 stored by inserisciriga matches no case and falls back
-                ' to row 0.
+                ' The rate is matched against the four Principale rates, as in aggiornatotali, so
+                ' the subtraction hits the row that the addition did.
                 Select Case DataGridView1.Rows.Item(DataGridView1.CurrentRow.Index).Cells(6).Value.ToString
-                    Case "Esente"
+                    Case Principale.IVA1.Text
                         indice = 0
                         ividassuta = 0
-                    Case "4"
+                    Case Principale.IVA2.Text
                         indice = 1
                         ividassuta = 4
-                    Case "10"
+                    Case Principale.IVA3.Text
                         indice = 2
                         ividassuta = 10
-                    Case "20"
+                    Case Principale.IVA4.Text
                         indice = 3
                         ividassuta = 20
                 End Select
