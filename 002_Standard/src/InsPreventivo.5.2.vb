@@ -9,19 +9,19 @@ Partial Public Class InsPreventivo
         If e.Button = Windows.Forms.MouseButtons.Right And DataGridView1.Rows.Count > 0 Then
             If MsgBox("Eliminare la riga selezionata? " & vbCrLf & "Descrizione: " & DataGridView1.CurrentRow.Cells(2).Value, MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                 indexiva = 0
-                ' Column 6 holds the VAT label. "Esente", "4", "10" and "20" map to rows 0 to 3 of
-                ' DataGridView2, and any other text leaves indexiva at 0.
+                ' Column 6 holds the VAT label. The four Principale rates map to rows 0 to 3 of
+                ' DataGridView2, as when the row was added, and any other text leaves indexiva at 0.
                 ivaporz = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(6).Value.ToString
-                If ivaporz = "Esente" Then
+                If ivaporz = Principale.IVA1.Text Then
                     indexiva = 0
                     ivaporz = 0
-                ElseIf ivaporz = "4" Then
+                ElseIf ivaporz = Principale.IVA2.Text Then
                     indexiva = 1
                     ivaporz = 4
-                ElseIf ivaporz = "10" Then
+                ElseIf ivaporz = Principale.IVA3.Text Then
                     indexiva = 2
                     ivaporz = 10
-                ElseIf ivaporz = "20" Then
+                ElseIf ivaporz = Principale.IVA4.Text Then
                     indexiva = 3
                     ivaporz = 20
                 End If
