@@ -16,23 +16,23 @@ Partial Public Class zInsPreventivo
                 Dim valoreaggiuntivo As Integer
 
                 ' Column 6 holds the line's tax rate as text and picks the DataGridView2 row to
-                ' reduce: "Esente" is row 0, "4" row 1, "10" row 2, "20" row 3. Any other text
-                ' leaves the index at 0, so the exempt row is reduced.
+                ' reduce: the four Principale rates are rows 0 to 3, as when the row was added. Any
+                ' other text leaves the index at 0, so the first row is reduced.
                 riga = DataGridView1.Rows(Me.DataGridView1.CurrentRow.Index).Cells(6).Value.ToString
                 Select Case riga
-                    Case "Esente"
+                    Case Principale.IVA1.Text
                         RigaScontin = 0
                         valoreaggiuntivo = 0
 
-                    Case "4"
+                    Case Principale.IVA2.Text
                         RigaScontin = 1
                         valoreaggiuntivo = 4
 
-                    Case "10"
+                    Case Principale.IVA3.Text
                         RigaScontin = 2
                         valoreaggiuntivo = 10
 
-                    Case "20"
+                    Case Principale.IVA4.Text
                         RigaScontin = 3
                         valoreaggiuntivo = 20
 
