@@ -626,6 +626,10 @@ EsciDati:
         ' The normal path also falls through to this label. Err.Number is 0 then, so nothing is
         ' shown or logged.
         If Err.Number <> 0 Then
+            STARTC = 0
+            ENDC = 0
+            NumPagParziale = 1
+            RIGHEfatte = 0
 
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
 
