@@ -455,6 +455,7 @@ errorEMETTIFATTURA:
 errorRIEMPIMESI:
 
         If Err.Number <> 0 Then
+            If Me.objConnection.State = ConnectionState.Open Then Me.objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " + Me.Name.ToString + vbCrLf + "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim PATCHERRORAPP As String = Application.StartupPath + "\Error.log"
             System.IO.File.AppendAllText(PATCHERRORAPP, Date.Now.Day.ToString + "/" + Date.Now.Month.ToString + "/" + Date.Now.Year.ToString + " Ora:" + Date.Now.Hour.ToString + ":" + Date.Now.Minute.ToString + " - Error Number: " + Err.Number.ToString + " Line:" + Err.Erl.ToString + " in Form " + Me.Name.ToString + " - Descrizione Tecnica: " + Err.Description + vbCrLf)
