@@ -159,19 +159,19 @@ UsageError:
             If MsgBox("Eliminare la riga selezionata? " & vbCrLf & "Descrizione: " & DataGridView1.CurrentRow.Cells(2).Value, MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                 Dim iv As Integer = 0
                 Dim ivapos As Integer
-                ' Rate text maps to DataGridView2 rows: "Esente" 0, "4" 1, "10" 2, "20" 3. Any
-                ' other text leaves iv at 0.
+                ' The rate is matched against FIVA1 to FIVA4, as in aggiornatotali, so the
+                ' subtraction hits the row that the addition did.
                 Select Case DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(6).Value.ToString
-                    Case "Esente"
+                    Case CStr(FIVA1)
                         iv = 0
                         ivapos = 0
-                    Case "4"
+                    Case CStr(FIVA2)
                         iv = 1
                         ivapos = 4
-                    Case "10"
+                    Case CStr(FIVA3)
                         iv = 2
                         ivapos = 10
-                    Case "20"
+                    Case CStr(FIVA4)
                         iv = 3
                         ivapos = 20
 
