@@ -153,18 +153,19 @@ ErrorHandler:
             If MsgBox("Eliminare la riga selezionata? " + vbCrLf + "Descrizione: " & DataGridView1.CurrentRow.Cells(2).Value, MsgBoxStyle.YesNo) = vbYes Then
                 Dim pos As Integer = 0
                 Dim aliva As Integer
-                ' Any other rate text leaves pos at 0, so the amounts come off the first VAT row.
+                ' The rate is matched against FIVA1 to FIVA4, as in aggiornatotali, so the amounts
+                ' come off the row that they were added to.
                 Select Case DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(6).Value.ToString
-                    Case "Esente"
+                    Case CStr(FIVA1)
                         pos = 0
                         aliva = 0
-                    Case "4"
+                    Case CStr(FIVA2)
                         pos = 1
                         aliva = 4
-                    Case "10"
+                    Case CStr(FIVA3)
                         pos = 2
                         aliva = 10
-                    Case "20"
+                    Case CStr(FIVA4)
                         pos = 3
                         aliva = 20
                 End Select
