@@ -56,7 +56,8 @@ Partial Public Class ecommerce
 
         Dim sql_low As Object
         Dim SQLIKA As MySqlCommand
-        Dim SQLREADER As MySqlDataReader
+        Dim SQLREADER As MySqlDataReader = Nothing
+        Try
         ' TextBoxIkaShopTab holds the table prefix, placed directly before "hikashop_product".
         sql_low = "SELECT count(*) FROM " & TextBoxIkaShopTab.Text & "hikashop_product" & filtro_sql
 
@@ -143,9 +144,9 @@ Partial Public Class ecommerce
                             ' A higher online quantity is never loaded without the user's Yes.
                             ' Answering No leaves local data unchanged for this product.
                             If MsgBox("La Qtà Online è superiore alla Qtà in Locale di " & DEVENDERE & "pz." & vbCrLf & "Aumentare la Qtà Locale?", MsgBoxStyle.YesNo) = vbYes Then
-                                movimentocarico(sku, QtaOnline, NomeOnline, QtaOnline)
+                                movimentocarico(sku, DEVENDERE, NomeOnline, QtaOnline)
                                 If controlloDUE_ZERO = 1 Then
-                                    CALCOLASTATICOcarico(sku, DEVENDERE)
+                                    CALCOLASTATICOcarico(sku, QtaOnline)
                                 End If
                             End If
 
@@ -160,7 +161,10 @@ Partial Public Class ecommerce
             Next
             SQLREADER.Close()
         End If
-        If MysqlConn.State = ConnectionState.Open Then MysqlConn.Close()
+        Finally
+            If SQLREADER IsNot Nothing AndAlso Not SQLREADER.IsClosed Then SQLREADER.Close()
+            If MysqlConn.State = ConnectionState.Open Then MysqlConn.Close()
+        End Try
 
     End Sub
 
@@ -225,7 +229,7 @@ Partial Public Class ecommerce
         utenteNome = utenteNome.Replace("'", "''")
         Dim dati1 As String
 
-        dati1 = "INSERT INTO Operazioni (Data,Ora,Testo,Utente) VALUES ('" & Now.Date & "','" & Now.Hour & ":" & Now.Minute & "','Movimento CARICO merce: " & TextBox1.Text.Replace("'", "''") & "  Q.tà " & QtaDaVendere & "  Data " & DateTime.Today.Date & " Magazzino: ecommerce','" & utenteNome & "')"
+        dati1 = "INSERT INTO Operazioni (Data,Ora,Testo,Utente) VALUES ('" & Now.Date & "','" & Now.Hour & ":" & Now.Minute & "','Movimento CARICO merce: " & CodBarTemp.ToString.Replace("'", "''") & "  Q.tà " & QtaDaVendere & "  Data " & DateTime.Today.Date & " Magazzino: ecommerce','" & utenteNome & "')"
 
         Dim comando2 = New OleDbCommand(dati1, objConnection)
         Dim ris2 As OleDbDataAdapter = comando2.ExecuteScalar
@@ -337,9 +341,6 @@ FINE:
 
             Else
                 MsgBox("Nessuna connessione Internet!" & Chr(13) & "La merce sarà caricata solamente in locale.", MsgBoxStyle.Critical)
-                ' The form is closed, but this method still continues and writes the operation
-                ' log.
-                Me.Close()
             End If
         End If
 
