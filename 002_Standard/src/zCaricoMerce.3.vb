@@ -32,6 +32,7 @@ Err_gestione:
 
     Private Sub movimento()
         On Error GoTo Err_gestione
+        Dim raddoppiati As Boolean = False
         If objConnection.State = ConnectionState.Closed Then
             objConnection.Open()
         End If
@@ -66,6 +67,7 @@ Err_gestione:
         TextBox13.Text = TextBox13.Text.Replace("'", "''")
         'Note
         ComboBox1.Text = ComboBox1.Text.Replace("'", "''")
+        raddoppiati = True
 
         'DIM MERCE MERCEAGGIORNA INCASODISINCRONIZZZAZIONE
 
@@ -121,20 +123,8 @@ Err_gestione:
         If objConnection.State = ConnectionState.Open Then
             objConnection.Close()
         End If
-        TextBox1.Text = TextBox1.Text.Replace("''", "'")
-        TextBox2.Text = TextBox2.Text.Replace("''", "'")
-        TextBox3.Text = TextBox3.Text.Replace("''", "'")
-        TextBox4.Text = TextBox4.Text.Replace("''", "'")
-        TextBox5.Text = TextBox5.Text.Replace("''", "'")
-        TextBox6.Text = TextBox6.Text.Replace("''", "'")
-        TextBox7.Text = TextBox7.Text.Replace("''", "'")
-        TextBox8.Text = TextBox8.Text.Replace("''", "'")
-        TextBox9.Text = TextBox9.Text.Replace("''", "'")
-        TextBox10.Text = TextBox10.Text.Replace("''", "'")
-        TextBox11.Text = TextBox11.Text.Replace("''", "'")
-        TextBox12.Text = TextBox12.Text.Replace("''", "'")
-        TextBox13.Text = TextBox13.Text.Replace("''", "'")
-        ComboBox1.Text = ComboBox1.Text.Replace("''", "'")
+        ripristinaApici()
+        raddoppiati = False
         ' The comma is restored for display once the quote unescaping is done.
         TextBox13.Text = TextBox13.Text.Replace(".", ",")
 
@@ -190,6 +180,10 @@ Err_gestione:
         If Err.Number = 0 Then
 
         Else
+            If raddoppiati Then ripristinaApici()
+            If objReader IsNot Nothing AndAlso Not objReader.IsClosed Then objReader.Close()
+            If objReader2 IsNot Nothing AndAlso Not objReader2.IsClosed Then objReader2.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbCr & vbLf & _
                    "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim path As String = System.Windows.Forms.Application.StartupPath & "\Error.log"
@@ -199,6 +193,23 @@ Err_gestione:
         End If
     End Sub
 #End Region
+
+    Private Sub ripristinaApici()
+        TextBox1.Text = TextBox1.Text.Replace("''", "'")
+        TextBox2.Text = TextBox2.Text.Replace("''", "'")
+        TextBox3.Text = TextBox3.Text.Replace("''", "'")
+        TextBox4.Text = TextBox4.Text.Replace("''", "'")
+        TextBox5.Text = TextBox5.Text.Replace("''", "'")
+        TextBox6.Text = TextBox6.Text.Replace("''", "'")
+        TextBox7.Text = TextBox7.Text.Replace("''", "'")
+        TextBox8.Text = TextBox8.Text.Replace("''", "'")
+        TextBox9.Text = TextBox9.Text.Replace("''", "'")
+        TextBox10.Text = TextBox10.Text.Replace("''", "'")
+        TextBox11.Text = TextBox11.Text.Replace("''", "'")
+        TextBox12.Text = TextBox12.Text.Replace("''", "'")
+        TextBox13.Text = TextBox13.Text.Replace("''", "'")
+        ComboBox1.Text = ComboBox1.Text.Replace("''", "'")
+    End Sub
 
 #Region "connessione internet"
     Private Sub ConnessioneInternet()
@@ -304,7 +315,7 @@ Err_gestione:
             ' returns.
             DaA = Principale.DataMySql(DateTimePicker1.Value.Date, "D")
 
-            sql = "SELECT count(*) FROM Merce WHERE CODBAR=@codbar or CODINT=@codint"
+            sql = "SELECT count(*) FROM Merce WHERE (CODBAR=@codbar AND CODBAR<>'') OR (CODINT=@codint AND CODINT<>'')"
             objQuery = New MySqlCommand(sql, objConnection)
             objQuery.Parameters.AddWithValue("@codbar", TextBox1.Text)
             objQuery.Parameters.AddWithValue("@codint", TextBox2.Text)
@@ -327,7 +338,7 @@ Err_gestione:
             TextBox13.Enabled = True
 
             ' If both codes match different items, only the first returned ID is used.
-            sql = "SELECT ID FROM Merce WHERE CODBAR=@codbar or CODINT=@codint"
+            sql = "SELECT ID FROM Merce WHERE (CODBAR=@codbar AND CODBAR<>'') OR (CODINT=@codint AND CODINT<>'')"
             objQuery4 = New MySqlCommand(sql, objConnection)
             objQuery4.Parameters.AddWithValue("@codbar", TextBox1.Text)
             objQuery4.Parameters.AddWithValue("@codint", TextBox2.Text)
