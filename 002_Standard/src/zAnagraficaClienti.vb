@@ -380,6 +380,8 @@ L0:
 
         Dim datalimiteDMY As String = (Today.Day & "/" & Today.Month & "/" & Today.Year).ToString
 
+        On Error GoTo L0
+
         'Apri Connessione
         If objConnection.State = ConnectionState.Closed Then
             objConnection.Open()
@@ -468,7 +470,10 @@ L0:
         If objConnection.State = ConnectionState.Open Then
             objConnection.Close()
         End If
+L0:
         If Err.Number <> 0 Then
+            objConnection.Close()
+            objConnection2.Close()
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim nomefileerror As String = Application.StartupPath & "\Error.log"
             Dim stringaerror(17) As String
@@ -572,6 +577,7 @@ L0:
             Dim indicepro As Integer
             For indicepro = 0 To Quanti1 - 1
                 ActdataReader.Read()
+                If IsDBNull(ActdataReader.Item(5)) Then Continue For
                 data_nel_DB = CDate(ActdataReader.Item(5))
                 'vado a capo e controllo!
                 mese_nel_DB = data_nel_DB.Month
