@@ -240,6 +240,7 @@ Errore:
         End If
 Errore:
         If Err.Number Then
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & _
                 Str(Err.Number) & " in Form " & _
                 Me.Name.ToString + vbCrLf & _
