@@ -185,7 +185,7 @@ Public Class CaricoMerce
         If conta > 0 Then 'vuol dire che esiste nei listini e dobbiam caricare i dati 
             riempicampi()
         Else 'se non esiste nei listini deve esistere nella merce altrimenti è un nuovo prodotto
-            commandString = "SELECT count(*) FROM Merce WHERE CODBAR=@codbar OR CODINT=@codint"
+            commandString = "SELECT count(*) FROM Merce WHERE (CODBAR=@codbar AND CODBAR<>'') OR (CODINT=@codint AND CODINT<>'')"
             Dim cmd As New OleDbCommand(commandString, objConnection)
             cmd.Parameters.AddWithValue("@codbar", TextBox1.Text)
             cmd.Parameters.AddWithValue("@codint", TextBox2.Text)
@@ -321,6 +321,15 @@ Error_:
 ' the message and writes to Error.log.
 Label1:
         If Err.Number Then
+            If reader3 IsNot Nothing AndAlso Not reader3.IsClosed Then
+                reader3.Close()
+            End If
+            If objConnection.State = ConnectionState.Open Then
+                objConnection.Close()
+            End If
+            If objConnection2.State = ConnectionState.Open Then
+                objConnection2.Close()
+            End If
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             ' Date parts are not zero-padded, so 9 hours 7 minutes is written as "9:7".
             Dim mystring() As String = {Date.Now.Day.ToString, "/", Date.Now.Month.ToString, "/", Date.Now.Year.ToString, " Ora:", CStr(Date.Now.Hour), ":", CStr(Date.Now.Minute), " - Error Number: ", CStr(Err.Number), " Line:", CStr(Err.Erl), " in Form ", Me.Name.ToString, " - Descrizione Tecnica: ", Err.Description, vbCrLf}
@@ -400,8 +409,8 @@ Label1:
             reader.Close()
 
 
-            If objConnectionbis.State = ConnectionState.Closed Then
-                objConnectionbis.Open()
+            If objConnectionbis.State = ConnectionState.Open Then
+                objConnectionbis.Close()
             End If
 
         Else
@@ -412,6 +421,12 @@ Label1:
         End If
 label1:
         If Err.Number Then
+            If objConnection.State = ConnectionState.Open Then
+                objConnection.Close()
+            End If
+            If objConnectionbis.State = ConnectionState.Open Then
+                objConnectionbis.Close()
+            End If
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim mystring() As String = {Date.Now.Day.ToString, "/", Date.Now.Month.ToString, "/", Date.Now.Year.ToString, " Ora:", CStr(Date.Now.Hour), ":", CStr(Date.Now.Minute), " - Error Number: ", CStr(Err.Number), " Line:", CStr(Err.Erl), " in Form ", Me.Name.ToString, " - Descrizione Tecnica: ", Err.Description, vbCrLf}
             File.AppendAllText(System.Windows.Forms.Application.StartupPath & "\Error.log", String.Concat(mystring))
@@ -758,7 +773,9 @@ Label1:
         riempicombomagazzini()
         riempiCombo()
 
-        ComboBox1.SelectedIndex = 0
+        If ComboBox1.Items.Count > 0 Then
+            ComboBox1.SelectedIndex = 0
+        End If
         ' Unchecking and rechecking makes CheckedChanged fire even when the button was already
         ' checked. That re-enables and focuses the barcode box.
         RadioButton1.Checked = False
@@ -782,6 +799,7 @@ Err_gestione:
 
     Private Sub movimento()
         On Error GoTo Err_gestione
+        Dim raddoppiati As Boolean = False
         If objConnection.State = ConnectionState.Closed Then
             objConnection.Open()
         End If
@@ -814,6 +832,7 @@ Err_gestione:
         TextBox13.Text = TextBox13.Text.Replace("'", "''")
         'Note
         ComboBox1.Text = ComboBox1.Text.Replace("'", "''")
+        raddoppiati = True
 
         'DIM MERCE MERCEAGGIORNA INCASODISINCRONIZZZAZIONE
 
@@ -871,20 +890,8 @@ Err_gestione:
         If objConnection.State = ConnectionState.Open Then
             objConnection.Close()
         End If
-        TextBox1.Text = TextBox1.Text.Replace("''", "'")
-        TextBox2.Text = TextBox2.Text.Replace("''", "'")
-        TextBox3.Text = TextBox3.Text.Replace("''", "'")
-        TextBox4.Text = TextBox4.Text.Replace("''", "'")
-        TextBox5.Text = TextBox5.Text.Replace("''", "'")
-        TextBox6.Text = TextBox6.Text.Replace("''", "'")
-        TextBox7.Text = TextBox7.Text.Replace("''", "'")
-        TextBox8.Text = TextBox8.Text.Replace("''", "'")
-        TextBox9.Text = TextBox9.Text.Replace("''", "'")
-        TextBox10.Text = TextBox10.Text.Replace("''", "'")
-        TextBox11.Text = TextBox11.Text.Replace("''", "'")
-        TextBox12.Text = TextBox12.Text.Replace("''", "'")
-        TextBox13.Text = TextBox13.Text.Replace("''", "'")
-        ComboBox1.Text = ComboBox1.Text.Replace("''", "'")
+        ripristinaApici()
+        raddoppiati = False
 
         ' Sync is tried only when ModuloROL is 1, and the local movement is already written at
         ' this point.
@@ -939,6 +946,10 @@ Err_gestione:
         If Err.Number = 0 Then
 
         Else
+            If raddoppiati Then ripristinaApici()
+            If objReader IsNot Nothing AndAlso Not objReader.IsClosed Then objReader.Close()
+            If objReader2 IsNot Nothing AndAlso Not objReader2.IsClosed Then objReader2.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbCr & vbLf & _
                    "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim path As String = System.Windows.Forms.Application.StartupPath & "\Error.log"
@@ -948,6 +959,23 @@ Err_gestione:
         End If
     End Sub
 #End Region
+
+    Private Sub ripristinaApici()
+        TextBox1.Text = TextBox1.Text.Replace("''", "'")
+        TextBox2.Text = TextBox2.Text.Replace("''", "'")
+        TextBox3.Text = TextBox3.Text.Replace("''", "'")
+        TextBox4.Text = TextBox4.Text.Replace("''", "'")
+        TextBox5.Text = TextBox5.Text.Replace("''", "'")
+        TextBox6.Text = TextBox6.Text.Replace("''", "'")
+        TextBox7.Text = TextBox7.Text.Replace("''", "'")
+        TextBox8.Text = TextBox8.Text.Replace("''", "'")
+        TextBox9.Text = TextBox9.Text.Replace("''", "'")
+        TextBox10.Text = TextBox10.Text.Replace("''", "'")
+        TextBox11.Text = TextBox11.Text.Replace("''", "'")
+        TextBox12.Text = TextBox12.Text.Replace("''", "'")
+        TextBox13.Text = TextBox13.Text.Replace("''", "'")
+        ComboBox1.Text = ComboBox1.Text.Replace("''", "'")
+    End Sub
 
 #Region "connessione internet"
     Private Sub ConnessioneInternet()
@@ -1051,7 +1079,7 @@ Err_gestione:
             DaA = DateTimePicker1.Value.Month & "/" & DateTimePicker1.Value.Day & "/" & DateTimePicker1.Value.Year
             ' Only this last assignment of DaA is used: the picker date as month/day/year.
 
-            sql = "SELECT count(*) FROM Merce WHERE CODBAR=@codbar or CODINT=@codint"
+            sql = "SELECT count(*) FROM Merce WHERE (CODBAR=@codbar AND CODBAR<>'') OR (CODINT=@codint AND CODINT<>'')"
             objQuery = New OleDbCommand(sql, objConnection)
             objQuery.Parameters.AddWithValue("@codbar", TextBox1.Text)
             objQuery.Parameters.AddWithValue("@codint", TextBox2.Text)
@@ -1074,7 +1102,7 @@ Err_gestione:
             TextBox13.Enabled = True
 
             ' If both codes match different items, only the first returned ID is used.
-            sql = "SELECT ID FROM Merce WHERE CODBAR=@codbar or CODINT=@codint"
+            sql = "SELECT ID FROM Merce WHERE (CODBAR=@codbar AND CODBAR<>'') OR (CODINT=@codint AND CODINT<>'')"
             objQuery4 = New OleDbCommand(sql, objConnection)
             objQuery4.Parameters.AddWithValue("@codbar", TextBox1.Text)
             objQuery4.Parameters.AddWithValue("@codint", TextBox2.Text)
