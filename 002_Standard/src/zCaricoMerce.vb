@@ -228,7 +228,7 @@ Partial Public Class zCaricoMerce
             riempicampi()
         Else 'se non esiste nei listini deve esistere nella merce altrimenti è un nuovo prodotto
             ' Merce is read through the MySQL connection, where parameters bind by name.
-            commandString = "SELECT count(*) FROM Merce WHERE CODBAR=@codbar OR CODINT=@codint"
+            commandString = "SELECT count(*) FROM Merce WHERE (CODBAR=@codbar AND CODBAR<>'') OR (CODINT=@codint AND CODINT<>'')"
             Dim cmd As New MySqlCommand(commandString, objConnection)
             cmd.Parameters.AddWithValue("@codbar", TextBox1.Text)
             cmd.Parameters.AddWithValue("@codint", TextBox2.Text)
