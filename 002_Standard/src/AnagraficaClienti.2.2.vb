@@ -106,6 +106,7 @@ errore:
     Private Sub riempilista2()
         Dim dat As String
         dat = (Today.Month & "/" & Today.Day & "/" & Today.Year).ToString
+        On Error GoTo L0
         If objConnection.State = ConnectionState.Closed Then objConnection.Open()
 
         Dim filtro As String
@@ -171,7 +172,9 @@ errore:
             Next
         End If
         If objConnection.State = ConnectionState.Open Then objConnection.Close()
+L0:
         If Err.Number <> Nothing Then
+            objConnection.Close()
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim percorsoLog As String = Application.StartupPath & "\Error.log"
             File.AppendAllText(percorsoLog, DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbNewLine)
@@ -234,6 +237,7 @@ errore:
             Dim giornoN As Integer
             For i = 0 To trov - 1
                 r1.Read()
+                If IsDBNull(r1(5)) Then Continue For
                 dataN = r1(5)
                 meseN = dataN.Month
                 giornoN = dataN.Day
