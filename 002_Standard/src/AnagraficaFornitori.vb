@@ -272,6 +272,7 @@ L0:
         If objConnection.State = ConnectionState.Open Then objConnection.Close()
 L0:
         If Err.Number <> 0 Then
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim percorso As String = Application.StartupPath & "\Error.log"
             ' Impostiamo il messaggio dell'errore
