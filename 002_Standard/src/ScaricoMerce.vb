@@ -574,7 +574,7 @@ ErroreImpiegato:
             Dim ora = DateTimePicker1.Value.Month & "/" & DateTimePicker1.Value.Day & "/" & DateTimePicker1.Value.Year
 
 
-            sqlTabNum = "SELECT count(*) FROM Merce WHERE CODBAR=@codbar or CODINT=@codint"
+            sqlTabNum = "SELECT count(*) FROM Merce WHERE (CODBAR=@codbar AND CODBAR<>'') OR (CODINT=@codint AND CODINT<>'')"
 
             cmdc5 = New OleDbCommand(sqlTabNum, objConnection)
             cmdc5.Parameters.AddWithValue("@codbar", TextBox1.Text)
@@ -590,7 +590,7 @@ ErroreImpiegato:
                 ' The quantity box opens only once the article exists.
                 TextBox13.Enabled = True
                 'recupero id articolo
-                sql1 = "SELECT ID FROM Merce WHERE CODBAR=@codbar or CODINT=@codint"
+                sql1 = "SELECT ID FROM Merce WHERE (CODBAR=@codbar AND CODBAR<>'') OR (CODINT=@codint AND CODINT<>'')"
                 cmd14 = New OleDbCommand(sql1, objConnection)
                 cmd14.Parameters.AddWithValue("@codbar", TextBox1.Text)
                 cmd14.Parameters.AddWithValue("@codint", TextBox2.Text)
@@ -1064,7 +1064,7 @@ ErroreImpiegato:
         Dim Reader5 As OleDbDataReader
 
         'controllo se esiste gia il codice a barre o l'interno
-        sql = "SELECT count(*) FROM Merce WHERE (CODBAR=@codbar or CODINT=@codint)"
+        sql = "SELECT count(*) FROM Merce WHERE ((CODBAR=@codbar AND CODBAR<>'') OR (CODINT=@codint AND CODINT<>''))"
 
         cmd = New OleDbCommand(sql, objConnection)
         cmd.Parameters.AddWithValue("@codbar", TextBox1.Text)
@@ -1077,7 +1077,7 @@ ErroreImpiegato:
 
         If numrow > 0 Then
             'prendo articolo
-            sql1 = "SELECT ID FROM Merce WHERE (CODBAR=@codbar or CODINT=@codint)"
+            sql1 = "SELECT ID FROM Merce WHERE ((CODBAR=@codbar AND CODBAR<>'') OR (CODINT=@codint AND CODINT<>''))"
             cmd10 = New OleDbCommand(sql1, objConnection)
             cmd10.Parameters.AddWithValue("@codbar", TextBox1.Text)
             cmd10.Parameters.AddWithValue("@codint", TextBox2.Text)
