@@ -573,7 +573,7 @@ ErroreImpiegato:
             Dim ora = Principale.DataMySql(DateTimePicker1.Value, "D")
 
 
-            sqlTabNum = "SELECT count(*) FROM Merce WHERE CODBAR=@codbar or CODINT=@codint"
+            sqlTabNum = "SELECT count(*) FROM Merce WHERE (CODBAR=@codbar AND CODBAR<>'') OR (CODINT=@codint AND CODINT<>'')"
 
             cmdc5 = New MySqlCommand(sqlTabNum, objConnection)
             cmdc5.Parameters.AddWithValue("@codbar", TextBox1.Text)
@@ -589,7 +589,7 @@ ErroreImpiegato:
                 ' The quantity box opens only once the article exists.
                 TextBox13.Enabled = True
                 'recupero id articolo
-                sql1 = "SELECT ID FROM Merce WHERE CODBAR=@codbar or CODINT=@codint"
+                sql1 = "SELECT ID FROM Merce WHERE (CODBAR=@codbar AND CODBAR<>'') OR (CODINT=@codint AND CODINT<>'')"
                 cmd14 = New MySqlCommand(sql1, objConnection)
                 cmd14.Parameters.AddWithValue("@codbar", TextBox1.Text)
                 cmd14.Parameters.AddWithValue("@codint", TextBox2.Text)
@@ -1063,7 +1063,7 @@ ErroreImpiegato:
         Dim Reader5 As MySqlDataReader
 
         'controllo se esiste gia il codice a barre o l'interno
-        sql = "SELECT count(*) FROM Merce WHERE (CODBAR=@codbar or CODINT=@codint)"
+        sql = "SELECT count(*) FROM Merce WHERE ((CODBAR=@codbar AND CODBAR<>'') OR (CODINT=@codint AND CODINT<>''))"
 
         cmd = New MySqlCommand(sql, objConnection)
         cmd.Parameters.AddWithValue("@codbar", TextBox1.Text)
@@ -1076,7 +1076,7 @@ ErroreImpiegato:
 
         If numrow > 0 Then
             'prendo articolo
-            sql1 = "SELECT ID FROM Merce WHERE (CODBAR=@codbar or CODINT=@codint)"
+            sql1 = "SELECT ID FROM Merce WHERE ((CODBAR=@codbar AND CODBAR<>'') OR (CODINT=@codint AND CODINT<>''))"
             cmd10 = New MySqlCommand(sql1, objConnection)
             cmd10.Parameters.AddWithValue("@codbar", TextBox1.Text)
             cmd10.Parameters.AddWithValue("@codint", TextBox2.Text)
