@@ -32,7 +32,7 @@ Partial Public Class Vendita
             ' whatever the PC's regional settings. The bound includes movements dated on the
             ' chosen day.
             dt = DateTimePicker1.Value.Month & "/" & DateTimePicker1.Value.Day & "/" & DateTimePicker1.Value.Year
-            strSQL = "SELECT count(*) FROM Merce WHERE CODBAR=? or CODINT=?"
+            strSQL = "SELECT count(*) FROM Merce WHERE (CODBAR=? AND CODBAR<>'') OR (CODINT=? AND CODINT<>'')"
 
             objCommand = New OleDb.OleDbCommand(strSQL, objConnection)
             objCommand.Parameters.AddWithValue("@CODBAR", TextBox1.Text)
@@ -49,7 +49,7 @@ Partial Public Class Vendita
                 TextBox14.Text = "0"
             Else
                 TextBox13.Enabled = True
-                strSQL = "SELECT ID FROM Merce WHERE CODBAR=? or CODINT=?"
+                strSQL = "SELECT ID FROM Merce WHERE (CODBAR=? AND CODBAR<>'') OR (CODINT=? AND CODINT<>'')"
 
                 rsmovimenti = New OleDb.OleDbCommand(strSQL, objConnection)
                 rsmovimenti.Parameters.AddWithValue("@CODBAR", TextBox1.Text)
