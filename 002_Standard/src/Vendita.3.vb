@@ -183,7 +183,7 @@ Partial Public Class Vendita
             datavendita = DateTimePicker1.Value.Month & "/" & DateTimePicker1.Value.Day & "/" & DateTimePicker1.Value.Year
 
             ' Matches the product on either code box. Only the first ID returned is used.
-            Dim sql As String = "SELECT count(*) FROM Merce WHERE (CODBAR=? or CODINT=?)"
+            Dim sql As String = "SELECT count(*) FROM Merce WHERE ((CODBAR=? AND CODBAR<>'') OR (CODINT=? AND CODINT<>''))"
             Dim cmd As New OleDb.OleDbCommand(sql, objConnection)
             cmd.Parameters.AddWithValue("?", TextBox1.Text)
             cmd.Parameters.AddWithValue("?", TextBox2.Text)
@@ -194,7 +194,7 @@ Partial Public Class Vendita
 
             If conta > 0 Then
 
-                sql = "SELECT ID FROM Merce WHERE (CODBAR=? or CODINT=?)"
+                sql = "SELECT ID FROM Merce WHERE ((CODBAR=? AND CODBAR<>'') OR (CODINT=? AND CODINT<>''))"
                 Dim cmd3 As New OleDb.OleDbCommand(sql, objConnection)
                 cmd3.Parameters.AddWithValue("?", TextBox1.Text)
                 cmd3.Parameters.AddWithValue("?", TextBox2.Text)
