@@ -176,9 +176,9 @@ Scm:
                     NumeroRighe = 0
                     Dim I As Integer
                     For I = 0 To DataGridView1.Rows.Count - 1
-                        ' Each row's column 3 text takes Int(length / 35) + 1 printed lines, e.g.
-                        ' 70 characters take 3 lines. Every row needs a value in column 3 here.
-                        NumeroRighe = NumeroRighe + (Int(DataGridView1.Rows(I).Cells(3).Value.ToString.Length / 35) + 1)
+                        ' Each row's column 3 text takes (length - 1) \ 35 + 1 printed lines, e.g.
+                        ' 70 characters take 2 lines. Every row needs a value in column 3 here.
+                        NumeroRighe = NumeroRighe + ((DataGridView1.Rows(I).Cells(3).Value.ToString.Length - 1) \ 35 + 1)
                     Next
                     ' A page holds 20 rows when no text runs past one line, and 14 once any text
                     ' does. With 14 per page the smallest fraction is 1/14, so the 0.01 round-up
