@@ -53,9 +53,9 @@ Partial Public Class DelRicevutaFiscale
             Else
                 NumeroRighe = 0
                 For I As Integer = 0 To DataGridView1.Rows.Count - 1 Step 1
-                    ' A description in column 3 takes Int(length / 35) + 1 printed lines. A
+                    ' A description in column 3 takes (length - 1) \ 35 + 1 printed lines. A
                     ' 40-character text counts as 2.
-                    NumeroRighe = NumeroRighe + (Int(DataGridView1.Rows(I).Cells(3).Value.ToString.Length / 35) + 1)
+                    NumeroRighe = NumeroRighe + ((DataGridView1.Rows(I).Cells(3).Value.ToString.Length - 1) \ 35 + 1)
                 Next
 
                 ' If no description wraps, a page holds 20 rows. If any description wraps, it
