@@ -164,7 +164,7 @@ Partial Class DelRicevutaFiscale
                     ' Rows used by this description: 80 characters give Int(80 / 35) + 1 = 3 rows.
                     ' Chunks 0-35 and 35-70 each advance the row, and the last 10 characters stay
                     ' on the third row with the amounts.
-                    Righe_I = Int(DataGridView1.Rows(RigaI).Cells(3).Value.ToString().Length / 35) + 1
+                    Righe_I = (DataGridView1.Rows(RigaI).Cells(3).Value.ToString().Length - 1) \ 35 + 1
                     Dim c As Integer
                     c = 0
                     For w As Integer = 0 To Righe_I - 1
@@ -488,9 +488,9 @@ Partial Class DelRicevutaFiscale
             STARTC = 0 : ENDC = 0 : NumPagParziale = 1 : NumeroRighe = 0
             For u As Integer = 0 To DataGridView1.Rows.Count - 1
 
-                ' Rows are counted here as Int(length / 35) + 1 per item, so a 70-character
+                ' Rows are counted here as (length - 1) \ 35 + 1 per item, so a 70-character
                 ' description counts 3.
-                NumeroRighe = NumeroRighe + (Int(DataGridView1.Rows(u).Cells(3).Value.ToString().Length / 35) + 1)
+                NumeroRighe = NumeroRighe + ((DataGridView1.Rows(u).Cells(3).Value.ToString().Length - 1) \ 35 + 1)
 
             Next
             ' Subtracting 0.01 keeps an exact multiple from adding an empty page. With 20 rows per
