@@ -201,10 +201,10 @@ Partial Public Class FatturePAFast
                     End If
                     RIGHEfatte += 1
                 Else ' Descrizione articolo maggiore della Riga / Serie di If che controlla la lunghezza della Descrizione
-                    ' Line count is Int(length / 35) + 1, each line holding IntDescPro (35)
+                    ' Line count is (length - 1) \ 35 + 1, each line holding IntDescPro (35)
                     ' characters. An 80-character description gives Int(2.29) + 1 = 3 lines:
                     ' characters 0-34, 35-69 and 70-79.
-                    Dim MultilineDesc As Integer = Int(DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length / IntDescPro) + 1
+                    Dim MultilineDesc As Integer = (DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length - 1) \ IntDescPro + 1
                     Dim SubStrLen As Integer = 0
                     For A As Integer = 0 To MultilineDesc - 1 'Mulilinee della Descrizione
                         If DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length > (A + 1) * IntDescPro Then
@@ -551,7 +551,7 @@ Partial Public Class FatturePAFast
             For TR = 0 To DataGridView1.Rows.Count - 1
                 ' This divisor of 35 must equal IntDescPro used for wrapping. Otherwise
                 ' NumeroRighe and the page count disagree with the lines actually printed.
-                NumeroRighe = NumeroRighe + (Int(DataGridView1.Rows(TR).Cells(3).Value.ToString.Length / 35) + 1)
+                NumeroRighe = NumeroRighe + ((DataGridView1.Rows(TR).Cells(3).Value.ToString.Length - 1) \ 35 + 1)
             Next
             ' The page count rounds up, and the 0.01 keeps exact multiples from adding an empty
             ' page. With 20 lines per page, 45 lines give Int(3.24) = 3 pages and 40 lines give
