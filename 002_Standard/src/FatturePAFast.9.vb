@@ -247,9 +247,9 @@ Partial Public Class FatturePAFast
                     DataGridView1.Rows(y).Cells(3).Value = DataGridView1.Rows(y).Cells(3).Value.ToString.Replace("  ", " ")
                 Next
                 For y As Integer = 0 To DataGridView1.Rows.Count - 1
-                    ' Each description counts as Int(length / 35) + 1 printed lines. For example,
+                    ' Each description counts as (length - 1) \ 35 + 1 printed lines. For example,
                     ' a 50-character description counts as Int(1.43) + 1 = 2 lines.
-                    NumeroRighe = NumeroRighe + (Int(DataGridView1.Rows(y).Cells(3).Value.ToString.Length / 35) + 1)
+                    NumeroRighe = NumeroRighe + ((DataGridView1.Rows(y).Cells(3).Value.ToString.Length - 1) \ 35 + 1)
                 Next
 
                 ' Pages hold 20 rows only when every description fits on one line. Otherwise each
