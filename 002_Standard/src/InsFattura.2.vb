@@ -372,9 +372,9 @@ err_Renamed:
                 Next
                 For conta2 = 0 To DataGridView1.Rows.Count - 1
 
-                    ' Each description counts as Int(length / 35) + 1 printed lines, so 80
-                    ' characters count as 3 lines and exactly 35 characters count as 2.
-                    NumeroRighe = NumeroRighe + (Int(DataGridView1.Rows(conta2).Cells(3).Value.ToString.Length / 35) + 1)
+                    ' Each description counts as (length - 1) \ 35 + 1 printed lines, so 80
+                    ' characters count as 3 lines and exactly 35 characters count as 1.
+                    NumeroRighe = NumeroRighe + ((DataGridView1.Rows(conta2).Cells(3).Value.ToString.Length - 1) \ 35 + 1)
                 Next
                 ' When every description fits on one line, the total equals the row count and a
                 ' page holds 20 rows; if any row wraps, a page holds 14.
