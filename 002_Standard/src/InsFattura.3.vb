@@ -240,7 +240,7 @@ Partial Public Class InsFattura
                     ' Number of 35-character chunks, counted the same way as at the end of the
                     ' method (length / 35, plus one). For example, a 50-character description
                     ' gives Int(1,43)+1 = 2 chunks: characters 0-34, then the remaining 15.
-                    spazio1 = (Int(DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length / numchar)) + 1
+                    spazio1 = ((DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length - 1) \ numchar) + 1
                     Dim asterisco As Integer = 0
                     For conta_per = 0 To spazio1 - 1
                         If DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length > (conta_per + 1) * numchar Then
@@ -627,7 +627,7 @@ Partial Public Class InsFattura
             For conta As Integer = 0 To DataGridView1.Rows.Count - 1
                 ' 35 here matches numchar used for wrapping. If they differ, the page count
                 ' and the printed lines disagree.
-                NumeroRighe = NumeroRighe + (Int(DataGridView1.Rows(conta).Cells(3).Value.ToString.Length / 35) + 1)
+                NumeroRighe = NumeroRighe + ((DataGridView1.Rows(conta).Cells(3).Value.ToString.Length - 1) \ 35 + 1)
             Next
             ' Int(1 + n/R - 0,01) rounds n/R up to whole pages. For example, with R = 20: n = 40
             ' gives Int(2,99) = 2, n = 41 gives Int(3,04) = 3, and n = 0 gives 0.
