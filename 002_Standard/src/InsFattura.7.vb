@@ -273,9 +273,9 @@ Partial Public Class InsFattura
                 Else
                     NumeroRighe = 0
                     For i As Integer = 0 To DataGridView1.Rows.Count - 1
-                        ' Each row takes Int(length / 35) + 1 printed lines for its column 3 text.
-                        ' For example, 70 characters count as 3 lines and 34 characters as 1.
-                        NumeroRighe = NumeroRighe + (Int(DataGridView1.Rows.Item(i).Cells(3).Value.ToString.Length / 35) + 1)
+                        ' Each row takes (length - 1) \ 35 + 1 printed lines for its column 3 text.
+                        ' For example, 70 characters count as 2 lines and 34 characters as 1.
+                        NumeroRighe = NumeroRighe + ((DataGridView1.Rows.Item(i).Cells(3).Value.ToString.Length - 1) \ 35 + 1)
                     Next i
                     ' When every row fits on one line the page holds 20 rows; if any row wraps,
                     ' the limit drops to 14.
