@@ -45,9 +45,9 @@ Partial Public Class InsRicevutaFiscale
                 NumeroRighe = 0
                 For m = 0 To DataGridView1.Rows.Count - 1
                     ' Each row takes one printed line per started 35 characters of column 3, so 34
-                    ' characters give 1 line, 35 give 2 and 70 give 3. Column 3 must hold a value
+                    ' characters give 1 line, 35 give 1 and 70 give 2. Column 3 must hold a value
                     ' in every row, since ToString is called on it.
-                    NumeroRighe = NumeroRighe + (Int(DataGridView1.Rows(m).Cells(3).Value.ToString.Length / 35) + 1)
+                    NumeroRighe = NumeroRighe + ((DataGridView1.Rows(m).Cells(3).Value.ToString.Length - 1) \ 35 + 1)
                 Next
 
                 ' The 20-line page is used only when no row wraps. One wrapped row drops the whole
