@@ -365,10 +365,10 @@ errore:
                     Next
                     Dim x As Integer
                     For x = 0 To DataGridView1.Rows.Count - 1
-                        ' Each description takes Int(length / 35) + 1 printed lines. A
-                        ' 34-character text takes 1 line, 35 characters take 2, and 71 characters
+                        ' Each description takes (length - 1) \ 35 + 1 printed lines. A
+                        ' 34-character text takes 1 line, 35 characters take 1, and 71 characters
                         ' take 3.
-                        NumeroRighe = NumeroRighe + (Int(DataGridView1.Rows(x).Cells(3).Value.ToString.Length / 35) + 1)
+                        NumeroRighe = NumeroRighe + ((DataGridView1.Rows(x).Cells(3).Value.ToString.Length - 1) \ 35 + 1)
                     Next
                     ' The totals are equal only when no description wraps. Any wrap cuts the page
                     ' to 14 rows.
