@@ -229,9 +229,9 @@ errore:
                 Else
                     NumeroRighe = 0
                     For i = 0 To DataGridView1.Rows.Count - 1
-                        ' Each row's description in cell 3 takes Int(length / 35) + 1 printed
-                        ' lines, so 34 characters take 1 line, 35 take 2 and 70 take 3.
-                        NumeroRighe = NumeroRighe + (Int(DataGridView1.Rows(i).Cells(3).Value.ToString.Length / 35) + 1)
+                        ' Each row's description in cell 3 takes (length - 1) \ 35 + 1 printed
+                        ' lines, so 34 characters take 1 line, 35 take 1 and 70 take 2.
+                        NumeroRighe = NumeroRighe + ((DataGridView1.Rows(i).Cells(3).Value.ToString.Length - 1) \ 35 + 1)
                     Next
                     ' The count equals the row count only when every description fits on one line.
                     ' Then 20 lines go on a page, otherwise 14.
