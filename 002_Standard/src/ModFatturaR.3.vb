@@ -197,7 +197,7 @@ Partial Public Class ModFatturaR
                 Else
                     ' Number of 35-character chunks for a long description. A 71-character text
                     ' gives Int(71 / 35) + 1 = 3 chunks: 0-34, 35-69 and 70.
-                    CaratteriP = Int(DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length / 35) + 1
+                    CaratteriP = (DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length - 1) \ 35 + 1
                     Chek = 0
                     For ó As Integer = 0 To CaratteriP - 1
 
@@ -575,7 +575,7 @@ Partial Public Class ModFatturaR
             For Crw As Integer = 0 To DataGridView1.Rows.Count - 1
                 ' Counts one line per row plus one more for every 35 characters of description, so
                 ' wrapped descriptions use up page slots.
-                NumeroRighe = NumeroRighe + (Int(DataGridView1.Rows(Crw).Cells(3).Value.ToString.Length / 35) + 1)
+                NumeroRighe = NumeroRighe + ((DataGridView1.Rows(Crw).Cells(3).Value.ToString.Length - 1) \ 35 + 1)
             Next
             ' Page count, rounded up by subtracting 0.01. With 20 lines per page, 40 lines give
             ' Int(1 + 1.99) = 2 pages and 41 lines give Int(1 + 2.04) = 3.
