@@ -243,9 +243,9 @@ Errore:
                 NumeroRighe = 0
                 For z As Integer = 0 To DataGridView1.Rows.Count - 1
                     ' Counts each row as one printed line per 35 characters of its cell 3 text,
-                    ' plus one. For example, 34 characters gives 1 line, 35 gives 2 and 70 gives
+                    ' plus one. For example, 34 characters gives 1 line, 35 gives 1 and 70 gives
                     ' 3.
-                    NumeroRighe = NumeroRighe + Int((DataGridView1.Rows(z).Cells(3).Value.ToString.Length / 35) + 1)
+                    NumeroRighe = NumeroRighe + ((DataGridView1.Rows(z).Cells(3).Value.ToString.Length - 1) \ 35 + 1)
                 Next
 
                 ' Allows 20 rows per page only when every description fits on one line. If any row
