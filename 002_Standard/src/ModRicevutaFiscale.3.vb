@@ -159,7 +159,7 @@ Partial Public Class ModRicevutaFiscale
                     Dim NumeroRigheRelativeAllaDescrizione As Integer
                     ' Long descriptions are cut into 35-character chunks. Example: 80 characters
                     ' gives Int(80/35)+1 = 3 lines, of 35, 35 and 10 characters.
-                    NumeroRigheRelativeAllaDescrizione = Int(DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length / 35) + 1
+                    NumeroRigheRelativeAllaDescrizione = (DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length - 1) \ 35 + 1
                     IloopCounter = 0
                     For j = 0 To NumeroRigheRelativeAllaDescrizione - 1
                         If DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length > (j + 1) * 35 Then
@@ -534,8 +534,8 @@ Partial Public Class ModRicevutaFiscale
             NumPagParziale = 1
             NumeroRighe = 0
             For IndiceRiga As Integer = 0 To DataGridView1.Rows.Count - 1
-                ' Each grid row needs Int(length/35)+1 slots for its description.
-                NumeroRighe = NumeroRighe + (Int(DataGridView1.Rows(IndiceRiga).Cells(3).Value.ToString.Length / 35) + 1)
+                ' Each grid row needs (length - 1) \ 35 + 1 slots for its description.
+                NumeroRighe = NumeroRighe + ((DataGridView1.Rows(IndiceRiga).Cells(3).Value.ToString.Length - 1) \ 35 + 1)
             Next
             ' The page count rounds NumeroRighe / RigheAssegnatePerPagina up, and the 0.01 keeps
             ' an exact multiple from adding a page. Example at 20 per page: 40 slots gives
