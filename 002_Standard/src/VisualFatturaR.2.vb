@@ -181,9 +181,9 @@ errore:
             Else
                 NumeroRighe = 0
                 For O = 0 To DataGridView1.Rows.Count - 1
-                    ' Each row's column 3 text takes Int(length / 35) + 1 printed lines, so 34
-                    ' characters take 1 line and 70 take 3.
-                    NumeroRighe = NumeroRighe + (Int(DataGridView1.Rows(O).Cells(3).Value.ToString().Length / 35) + 1)
+                    ' Each row's column 3 text takes (length - 1) \ 35 + 1 printed lines, so 34
+                    ' characters take 1 line and 70 take 2.
+                    NumeroRighe = NumeroRighe + ((DataGridView1.Rows(O).Cells(3).Value.ToString().Length - 1) \ 35 + 1)
                 Next
                 ' When every row fits on one line, a page holds 20 rows; once any row wraps, it
                 ' holds 14.
