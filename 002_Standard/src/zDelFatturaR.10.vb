@@ -40,10 +40,10 @@ Partial Public Class zDelFatturaR
                 Else
                     NumeroRighe = 0
                     For X = 0 To DataGridView1.Rows.Count - 1
-                        ' Each invoice line takes Int(length / 35) + 1 printed lines for its
-                        ' column 3 text. For example, 34 characters give 1 line, 35 give 2 and 70
-                        ' give 3.
-                        NumeroRighe = NumeroRighe + (Int((DataGridView1.Rows(X).Cells(3).Value.ToString.Length) / 35) + 1)
+                        ' Each invoice line takes (length - 1) \ 35 + 1 printed lines for its
+                        ' column 3 text. For example, 34 characters give 1 line, 35 give 1 and 70
+                        ' give 2.
+                        NumeroRighe = NumeroRighe + ((DataGridView1.Rows(X).Cells(3).Value.ToString.Length - 1) \ 35 + 1)
                     Next
                     ' If no description wraps, the page holds 20 lines. If any description wraps,
                     ' it holds 14.
