@@ -168,9 +168,9 @@ Errore:
                 Else
                     NumeroRighe = 0
                     For A As Integer = 0 To DataGridView1.Rows.Count - 1
-                        ' Each row takes Int(length/35)+1 printed lines from its column 3 text.
-                        ' For example, 34 characters take 1 line, 35 take 2 and 70 take 3.
-                        NumeroRighe = NumeroRighe + (Int(DataGridView1.Rows(A).Cells(3).Value.ToString.Length / 35) + 1)
+                        ' Each row takes (length - 1) \ 35 + 1 printed lines from its column 3 text.
+                        ' For example, 34 characters take 1 line, 35 take 1 and 70 take 2.
+                        NumeroRighe = NumeroRighe + ((DataGridView1.Rows(A).Cells(3).Value.ToString.Length - 1) \ 35 + 1)
                     Next
                     ' The sum equals the row count only when every text fits on one line. In that
                     ' case a page holds 20 rows, otherwise 14 lines.
