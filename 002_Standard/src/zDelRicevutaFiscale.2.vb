@@ -168,9 +168,9 @@ L0:
             Else
                 NumeroRighe = 0
                 For CuntRec = 0 To DataGridView1.Rows.Count - 1
-                    ' A row's column 3 text takes Int(length / 35) + 1 printed lines, so 0–34
-                    ' characters count as 1 line and 35–69 as 2.
-                    NumeroRighe = NumeroRighe + (Int(DataGridView1.Rows.Item(CuntRec).Cells.Item(3).Value.ToString.Length / 35) + 1)
+                    ' A row's column 3 text takes (length - 1) \ 35 + 1 printed lines, so 1–35
+                    ' characters count as 1 line and 36–70 as 2.
+                    NumeroRighe = NumeroRighe + ((DataGridView1.Rows.Item(CuntRec).Cells.Item(3).Value.ToString.Length - 1) \ 35 + 1)
                 Next
                 ' The total equals the row count only when every row takes one line; then 20 lines
                 ' fit a page, otherwise 14.
