@@ -229,7 +229,7 @@ Partial Public Class zDelRicevutaFiscale
                     ' This is the number of lines the description takes. For example, a
                     ' 50-character text gives Int(50 / 35) + 1 = 2 lines: characters 0-34, then
                     ' 35-49.
-                    RIGHEcorpo = Int(DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length / 35) + 1
+                    RIGHEcorpo = (DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length - 1) \ 35 + 1
 
                     CarDaMostrare = 0
 
@@ -689,7 +689,7 @@ Partial Public Class zDelRicevutaFiscale
             ' This counts the lines for the next print from scratch, at one line per 35 characters
             ' of description (or part of them), plus one.
             For t = 0 To DataGridView1.Rows.Count - 1 'PER OGNI RIGA DA STAMPARE
-                NumeroRighe = NumeroRighe + (Int(DataGridView1.Rows(t).Cells(3).Value.ToString.Length / 35) + 1)
+                NumeroRighe = NumeroRighe + ((DataGridView1.Rows(t).Cells(3).Value.ToString.Length - 1) \ 35 + 1)
 
             Next
             ' Taking away 0.01 keeps an exact multiple from adding an empty page. With 20 lines
