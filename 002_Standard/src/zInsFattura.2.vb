@@ -233,9 +233,9 @@ Err_Handler:
             Else
                 NumeroRighe = 0
                 For I = 0 To DataGridView1.Rows.Count - 1
-                    ' Each row takes Int(length / 35) + 1 print lines from its description in cell
+                    ' Each row takes (length - 1) \ 35 + 1 print lines from its description in cell
                     ' 3, e.g. 70 characters give Int(2) + 1 = 3 lines.
-                    NumeroRighe = NumeroRighe + Int(DataGridView1.Rows(I).Cells(3).Value.ToString.Length / 35) + 1
+                    NumeroRighe = NumeroRighe + (DataGridView1.Rows(I).Cells(3).Value.ToString.Length - 1) \ 35 + 1
                 Next
                 ' The total equals the row count only when every description fits on one line;
                 ' then 20 lines per page, otherwise 14.
