@@ -181,7 +181,7 @@ Partial Public Class zInsFattura
                     ' Example: 40 characters gives Int(1,14) + 1 = 2.
                     For i = 0 To DataGridView1.Rows.Count - 1
 
-                        NumeroRighe = NumeroRighe + (Int(DataGridView1.Rows.Item(i).Cells(3).Value.ToString.Length / 35) + 1)
+                        NumeroRighe = NumeroRighe + ((DataGridView1.Rows.Item(i).Cells(3).Value.ToString.Length - 1) \ 35 + 1)
                     Next
                     ' If no description wraps, 20 rows fit on a page, otherwise 14.
                     If NumeroRighe = DataGridView1.Rows.Count Then
