@@ -296,7 +296,7 @@ PrintDocument1.PrintPage
                     Dim CONDIZIONE As Integer
                     ' This is the number of 35-character chunks. An 80-character description gives
                     ' Int(80 / 35) + 1 = 3 chunks of 35, 35 and 10 characters.
-                    CONDIZIONE = Int(DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length / 35) + 1
+                    CONDIZIONE = (DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length - 1) \ 35 + 1
                     Dim LENGTHstringa As Integer
                     LENGTHstringa = 0
                     Dim appII As Integer
@@ -745,7 +745,7 @@ PrintDocument1.PrintPage
             ' This is recomputed for the next print run, and each grid row needs Int(length / 35)
             ' + 1 lines.
             For tot = 0 To DataGridView1.Rows.Count - 1
-                NumeroRighe = NumeroRighe + (Int(DataGridView1.Rows(tot).Cells(3).Value.ToString.Length / 35) + 1)
+                NumeroRighe = NumeroRighe + ((DataGridView1.Rows(tot).Cells(3).Value.ToString.Length - 1) \ 35 + 1)
             Next
             ' Pages are Int(1 + lines / RigheAssegnatePerPagina - 0.01), so 40 lines at 20 per
             ' page give 2 pages and 41 give 3. The 0.01 keeps an exact multiple from adding an
