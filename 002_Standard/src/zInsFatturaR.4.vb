@@ -76,9 +76,9 @@ Partial Public Class zInsFatturaR
                     NumeroRighe = 0
                     Dim n As Integer
                     For n = 0 To DataGridView1.Rows.Count - 1
-                        ' Each row takes Int(length / 35) + 1 printed lines of its cell 3 text: 34
-                        ' characters count as 1, 35 as 2, and 70 as 3.
-                        NumeroRighe = NumeroRighe + (Int(DataGridView1.Rows(n).Cells(3).Value.ToString.Length / 35) + 1)
+                        ' Each row takes (length - 1) \ 35 + 1 printed lines of its cell 3 text: 34
+                        ' characters count as 1, 35 as 1, and 70 as 2.
+                        NumeroRighe = NumeroRighe + ((DataGridView1.Rows(n).Cells(3).Value.ToString.Length - 1) \ 35 + 1)
                     Next
                     ' Twenty rows per page are used only when no description wraps; otherwise a
                     ' page holds 14 lines.
