@@ -338,9 +338,9 @@ ErrorHandler:
         Else
             NumeroRighe = 0
             For i As Integer = 0 To DataGridView1.Rows.Count - 1
-                ' A description takes Int(length/35) + 1 printed lines. For example, 34 characters
+                ' A description takes (length - 1) \ 35 + 1 printed lines. For example, 34 characters
                 ' take 1 line and 70 characters take Int(2) + 1 = 3 lines.
-                NumeroRighe = NumeroRighe + (Int(DataGridView1.Rows(i).Cells(3).Value.ToString.Length / 35) + 1)
+                NumeroRighe = NumeroRighe + ((DataGridView1.Rows(i).Cells(3).Value.ToString.Length - 1) \ 35 + 1)
             Next i
             ' Only when every description fits on one line do the lines equal the rows, and then
             ' 20 lines fit per page. With any wrapped description, 14 lines fit per page.
