@@ -243,9 +243,9 @@ errorHandler:
                     NumeroRighe = 0
                     Dim o As Integer
                     For o = 0 To DataGridView1.Rows.Count - 1
-                        ' Each row takes Int(length / 35) + 1 printed lines of its column 3 text.
-                        ' For example, 34 characters give 1 line, 35 give 2 and 70 give 3.
-                        NumeroRighe = CInt(NumeroRighe + (Int(DataGridView1.Rows(o).Cells(3).Value.ToString.Length / 35) + 1))
+                        ' Each row takes (length - 1) \ 35 + 1 printed lines of its column 3 text.
+                        ' For example, 34 characters give 1 line, 35 give 1 and 70 give 2.
+                        NumeroRighe = CInt(NumeroRighe + ((DataGridView1.Rows(o).Cells(3).Value.ToString.Length - 1) \ 35 + 1))
                     Next
                     ' If every row fits on one line, a page holds 20 rows. Otherwise it holds 14.
                     If NumeroRighe = DataGridView1.Rows.Count Then
