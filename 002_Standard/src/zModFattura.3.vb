@@ -232,9 +232,9 @@ Partial Public Class zModFattura
                     RIGHEfatte = RIGHEfatte + 1
                 Else
                     Dim y3 As Integer, x2 As Integer, Y2 As Integer
-                    ' Lines needed is Int(length / 35) + 1. For 80 characters that is 3 pieces:
+                    ' Lines needed is (length - 1) \ 35 + 1. For 80 characters that is 3 pieces:
                     ' 35, 35 and 10.
-                    y3 = Int(DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length / 35) + 1
+                    y3 = (DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length - 1) \ 35 + 1
                     x2 = 0
                     For Y2 = 0 To y3 - 1
                         If DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length > (Y2 + 1) * 35 Then
@@ -636,7 +636,7 @@ Partial Public Class zModFattura
             NumeroRighe = 0
             For ii = 0 To DataGridView1.Rows.Count - 1
                 ' Each description counts one line per started 35 characters, plus one.
-                NumeroRighe = NumeroRighe + (Int(DataGridView1.Rows(ii).Cells(3).Value.ToString.Length / 35) + 1)
+                NumeroRighe = NumeroRighe + ((DataGridView1.Rows(ii).Cells(3).Value.ToString.Length - 1) \ 35 + 1)
             Next
 
             ' Subtracting 0.01 stops an exact multiple from adding an empty page. With 20 lines
