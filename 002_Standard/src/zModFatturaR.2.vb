@@ -199,10 +199,10 @@ Errore:
                 Else
                     NumeroRighe = 0
                     For i = 0 To DataGridView1.Rows.Count - 1 Step 1
-                        ' Each description takes one line per started 35 characters, plus one: a
-                        ' 40-character text counts Int(1.14) + 1 = 2 lines, and exactly 35
-                        ' characters also counts 2.
-                        NumeroRighe = NumeroRighe + (Int(DataGridView1.Rows(i).Cells(3).Value.ToString.Length / 35) + 1)
+                        ' Each description takes one line per started 35 characters: a
+                        ' 40-character text counts (40 - 1) \ 35 + 1 = 2 lines, and exactly 35
+                        ' characters counts 1.
+                        NumeroRighe = NumeroRighe + ((DataGridView1.Rows(i).Cells(3).Value.ToString.Length - 1) \ 35 + 1)
                     Next
                     ' Only when every description fits on one line does a page keep 20 rows; a
                     ' single wrapped description drops every page to 14.
