@@ -141,7 +141,7 @@ Partial Class zModFatturaR
                     ' This is the number of 35-character pieces. A 50-character description gives
                     ' Int(50/35) + 1 = 2, printed as characters 0-34 and then 35-49 on the next
                     ' line.
-                    ValoreCalcolatoR = Int(DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length / 35) + 1
+                    ValoreCalcolatoR = (DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length - 1) \ 35 + 1
                     Acapo = 0
                     For f = 0 To ValoreCalcolatoR - 1
                         If DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length > (f + 1) * 35 Then
@@ -505,7 +505,7 @@ Partial Class zModFatturaR
             NumPagParziale = 1
             NumeroRighe = 0
             For R = 0 To DataGridView1.Rows.Count - 1
-                NumeroRighe = NumeroRighe + (Int(DataGridView1.Rows(R).Cells(3).Value.ToString.Length / 35) + 1)
+                NumeroRighe = NumeroRighe + ((DataGridView1.Rows(R).Cells(3).Value.ToString.Length - 1) \ 35 + 1)
             Next
             ' Page count rounds lines per page up: 40 lines at 20 per page gives Int(2.99) = 2,
             ' and 41 gives Int(3.04) = 3.
