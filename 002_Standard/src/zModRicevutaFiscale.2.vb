@@ -161,8 +161,8 @@ Exception:
                 NumeroRighe = 0
                 For i As Int32 = 0 To DataGridView1.Rows.Count - 1
                     ' Each row takes one printed line for every started 35 characters of the text
-                    ' in column 3: 34 characters give 1 line, 35 give 2, and 70 give 3.
-                    NumeroRighe = NumeroRighe + (Int(DataGridView1.Rows(i).Cells(3).Value.ToString.Length / 35) + 1)
+                    ' in column 3: 34 characters give 1 line, 35 give 1, and 70 give 2.
+                    NumeroRighe = NumeroRighe + ((DataGridView1.Rows(i).Cells(3).Value.ToString.Length - 1) \ 35 + 1)
                 Next
                 ' Equal counts mean no text wrapped, so 20 lines fit on a page. Any wrapped row
                 ' lowers this to 14, so 15 lines give Int(2.06) = 2 pages.
