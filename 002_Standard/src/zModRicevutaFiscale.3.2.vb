@@ -157,8 +157,8 @@ errHandler:
                 Dim i As Integer
                 For i = 0 To DataGridView1.Rows.Count - 1
                     ' Each row takes one printed line per started 35 characters of its description
-                    ' in cell 3. Lengths 0 to 34 take 1 line, 35 takes 2 and 70 takes 3.
-                    NumeroRighe = NumeroRighe + (Int(DataGridView1.Rows(i).Cells(3).Value.ToString.Length / 35) + 1)
+                    ' in cell 3. Lengths 0 to 34 take 1 line, 35 takes 1 and 70 takes 2.
+                    NumeroRighe = NumeroRighe + ((DataGridView1.Rows(i).Cells(3).Value.ToString.Length - 1) \ 35 + 1)
 
                 Next
 
