@@ -208,7 +208,7 @@ Partial Public Class zModRicevutaFiscale
                     ' A description of 35 or more characters is split into 35-character pieces,
                     ' one print line each. For example, 50 characters give Int(50/35)+1 = 2 lines:
                     ' 35 characters, then 15.
-                    RigheGenerate = Int(Me.DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length / 35) + 1
+                    RigheGenerate = (Me.DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length - 1) \ 35 + 1
                     Dim NumCarDescrizione As Integer = 0
 
                     For J As Integer = 0 To RigheGenerate - 1
@@ -603,9 +603,9 @@ Partial Public Class zModRicevutaFiscale
             NumeroRighe = 0
 
             For J As Integer = 0 To Me.DataGridView1.Rows.Count - 1
-                ' Each row needs Int(length/35)+1 print lines, so a 40-character description
+                ' Each row needs (length - 1) \ 35 + 1 print lines, so a 40-character description
                 ' counts as 2.
-                NumeroRighe = NumeroRighe + (Int(Me.DataGridView1.Rows(J).Cells(3).Value.ToString.Length / 35) + 1)
+                NumeroRighe = NumeroRighe + ((Me.DataGridView1.Rows(J).Cells(3).Value.ToString.Length - 1) \ 35 + 1)
             Next
             'qui calcoliamo il numero delle pagine
             NumPagine = Int(1 + (NumeroRighe / RigheAssegnatePerPagina - 0.01))
