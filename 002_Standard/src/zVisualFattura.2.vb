@@ -235,9 +235,9 @@ gestisci_errore:
             Else
                 NumeroRighe = 0
                 For f = 0 To DataGridView1.Rows.Count - 1
-                    ' Each description takes Int(length / 35) + 1 lines: 34 characters give 1
-                    ' line, 35 give 2 and 70 give 3.
-                    NumeroRighe = NumeroRighe + (Int(DataGridView1.Rows(f).Cells(3).Value.ToString.Length / 35) + 1)
+                    ' Each description takes (length - 1) \ 35 + 1 lines: 34 characters give 1
+                    ' line, 35 give 1 and 70 give 2.
+                    NumeroRighe = NumeroRighe + ((DataGridView1.Rows(f).Cells(3).Value.ToString.Length - 1) \ 35 + 1)
                 Next
                 'se il numero */* e' uguale al numero effettivo di righe da stampare
                 'non c'e' paginazione e quindi posso inserire 20 prodotti 
