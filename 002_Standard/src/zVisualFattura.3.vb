@@ -248,11 +248,11 @@ Partial Public Class zVisualFattura
                     RIGHEfatte = RIGHEfatte + 1
                 Else
 
-                    ' A long description takes Int(length / 35) + 1 slots, e.g. 80 characters
+                    ' A long description takes (length - 1) \ 35 + 1 slots, e.g. 80 characters
                     ' gives 3 chunks of 35, 35 and 10. This must match the count used for
                     ' NumeroRighe after the last page, or the page count and the slots drawn no
                     ' longer agree.
-                    Dim Righeda35 As Integer = Int(DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length / 35) + 1
+                    Dim Righeda35 As Integer = (DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length - 1) \ 35 + 1
                     Dim righe35c As Integer = 0
 
                     For R35 As Integer = 0 To Righeda35 - 1
@@ -668,7 +668,7 @@ Partial Public Class zVisualFattura
             ' Recounts the slots with the same 35-character rule as the printing loop, ready for
             ' the next print.
             For i1 As Integer = 0 To DataGridView1.Rows.Count - 1
-                NumeroRighe = NumeroRighe + (Int(DataGridView1.Rows(i1).Cells(3).Value.ToString.Length / 35) + 1)
+                NumeroRighe = NumeroRighe + ((DataGridView1.Rows(i1).Cells(3).Value.ToString.Length - 1) \ 35 + 1)
             Next i1
             ' Rounds the page count up. With 20 slots per page, 40 slots gives Int(2,99) = 2 pages
             ' and 41 gives Int(3,04) = 3. With no rows at all the result is 0.
