@@ -199,9 +199,9 @@ errore:
 
                 NumeroRighe = 0
                 For riga = 0 To DataGridView1.Rows.Count - 1
-                    ' Each description in column 3 takes Int(length/35)+1 printed lines: 34
-                    ' characters take 1, 35 take 2, 70 take 3.
-                    NumeroRighe = NumeroRighe + (Int(DataGridView1.Rows(riga).Cells(3).Value.ToString.Length / 35) + 1)
+                    ' Each description in column 3 takes (length - 1) \ 35 + 1 printed lines: 34
+                    ' characters take 1, 35 take 1, 70 take 2.
+                    NumeroRighe = NumeroRighe + ((DataGridView1.Rows(riga).Cells(3).Value.ToString.Length - 1) \ 35 + 1)
                 Next
                 If NumeroRighe = DataGridView1.Rows.Count Then
                     RigheAssegnatePerPagina = 20
