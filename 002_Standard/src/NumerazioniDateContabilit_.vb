@@ -174,7 +174,7 @@ Public Class NumerazioniDateContabilità
                     dr1_3.Read()
                     ' A customer row marked "R", or one with no surname and no first name, is
                     ' shown by its company name; otherwise by surname and first name.
-                    If dr1_3(12) = "R" Or ((dr1_3(2).ToString = "") And (dr1_3(3).ToString = "")) Then
+                    If dr1_3(12).ToString = "R" Or ((dr1_3(2).ToString = "") And (dr1_3(3).ToString = "")) Then
                         DataGridView4.Rows(i).Cells(6).Value = dr1_3(1).ToString() 'CLIENTE
                     Else
                         DataGridView4.Rows(i).Cells(6).Value = dr1_3(2).ToString & " " & dr1_3(3).ToString() 'CLIENTE
