@@ -178,7 +178,7 @@ Err_:
                     dtrreader2.Read()
                     ' Or evaluates both sides. When field 12 is "R", or fields 2 and 3 are both
                     ' empty, field 1 is shown. Otherwise fields 2 and 3 are joined with a space.
-                    If dtrreader2(12) = "R" Or (dtrreader2(2).ToString = "" And dtrreader2(3).ToString = "") Then
+                    If dtrreader2(12).ToString = "R" Or (dtrreader2(2).ToString = "" And dtrreader2(3).ToString = "") Then
                         DataGridView4.Rows(i).Cells(4).Value = dtrreader2(1).ToString
                     Else
                         DataGridView4.Rows(i).Cells(4).Value = dtrreader2(2).ToString & " " & dtrreader2(3).ToString
