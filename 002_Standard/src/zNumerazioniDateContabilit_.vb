@@ -161,7 +161,7 @@ Public Class zNumerazioniDateContabilità
 
                     ' An 'R' in column 12, or empty columns 2 and 3, shows column 1 alone.
                     ' Otherwise columns 2 and 3 are joined with a space.
-                    If dreaderClienteC(12) = "R" Or (dreaderClienteC(2).ToString = "" And dreaderClienteC(3).ToString = "") Then
+                    If dreaderClienteC(12).ToString = "R" Or (dreaderClienteC(2).ToString = "" And dreaderClienteC(3).ToString = "") Then
                         DataGridView4.Rows(i).Cells(6).Value = dreaderClienteC(1).ToString
                     Else
                         DataGridView4.Rows(i).Cells(6).Value = dreaderClienteC(2).ToString & " " & dreaderClienteC(3).ToString
