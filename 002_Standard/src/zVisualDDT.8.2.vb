@@ -237,7 +237,7 @@ errorHandler:
                     appoggioReader.Read()
                     ' A type of "R", or empty columns 2 and 3, shows column 1 alone; otherwise
                     ' columns 2 and 3 are joined with a space.
-                    If appoggioReader(12) = "R" Or (appoggioReader(2).ToString = "" And appoggioReader(3).ToString = "") Then
+                    If appoggioReader(12).ToString = "R" Or (appoggioReader(2).ToString = "" And appoggioReader(3).ToString = "") Then
                         DataGridView4.Rows(ip).Cells(4).Value = appoggioReader(1).ToString
 
                     Else
