@@ -338,7 +338,7 @@ ERRORE:
                     myreader3.Read()
                     ' A row marked "R", or one with columns 2 and 3 both empty, shows column 1
                     ' alone. Otherwise columns 2 and 3 are shown joined by a space.
-                    If myreader3.Item(12) = "R" Or (myreader3.Item(2).ToString = "" And myreader3.Item(3).ToString = "") Then
+                    If myreader3.Item(12).ToString = "R" Or (myreader3.Item(2).ToString = "" And myreader3.Item(3).ToString = "") Then
                         DataGridView4.Rows(a).Cells(4).Value = myreader3.Item(1).ToString
                     Else
                         DataGridView4.Rows(a).Cells(4).Value = myreader3.Item(2).ToString + " " + myreader3.Item(3).ToString
