@@ -312,7 +312,7 @@ ErrorHandler:
                     reader.Read()
                     ' Invoices flagged "R", or with both item 2 and item 3 empty, show the single
                     ' item 1 value; otherwise item 2 and item 3 are joined with a space.
-                    If reader.Item(12) = "R" Or (reader.Item(2).ToString = "" And reader.Item(3).ToString = "") Then
+                    If reader.Item(12).ToString = "R" Or (reader.Item(2).ToString = "" And reader.Item(3).ToString = "") Then
                         DataGridView4.Rows(i).Cells(5).Value = reader.Item(1).ToString
                     Else
                         DataGridView4.Rows(i).Cells(5).Value = reader.Item(2).ToString & " " & reader.Item(3).ToString
