@@ -274,8 +274,8 @@ Partial Public Class ModFattura
                     Dim righeOcc, RES As Integer
                     ' This line count must match the one used for paging at the end of the method,
                     ' where 7 * 5 is the same 35 as INC. A description of 80 characters
-                    ' takes Int(80 / 35) + 1 = 3 lines.
-                    righeOcc = Int(DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length / INC) + 1
+                    ' takes (80 - 1) \ 35 + 1 = 3 lines.
+                    righeOcc = (DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length - 1) \ INC + 1
                     RES = 0
                     ' Each chunk holds INC characters, and only the last chunk holds the
                     ' remainder. For 80 characters the chunks are 0-34 and 35-69, then RES = 80 -
@@ -701,7 +701,7 @@ Partial Public Class ModFattura
             'calcolo le pagine necessarie a stampare le righe di descrizione
             NumeroRighe = 0
             For I = 0 To DataGridView1.Rows.Count - 1
-                NumeroRighe = NumeroRighe + (Int(DataGridView1.Rows(I).Cells(3).Value.ToString.Length / (7 * 5))) + 1
+                NumeroRighe = NumeroRighe + ((DataGridView1.Rows(I).Cells(3).Value.ToString.Length - 1) \ (7 * 5)) + 1
             Next
 
             ' This rounds the page count up. 40 lines at 20 per page give Int(1 + 2 - 0,01) = 2,
