@@ -145,9 +145,9 @@ Partial Public Class zInsFattura
                     For z = 0 To DataGridView1.Rows.Count - 1
 
 
-                        ' Each description takes Int(length / 35) + 1 printed lines, so 70
-                        ' characters count as 3 lines and 34 characters count as 1.
-                        NumeroRighe = NumeroRighe + Int(((Me.DataGridView1.Rows(z).Cells(3).Value.ToString.Length) / 35)) + 1
+                        ' Each description takes (length - 1) \ 35 + 1 printed lines, so 70
+                        ' characters count as 2 lines and 35 characters count as 1.
+                        NumeroRighe = NumeroRighe + (Me.DataGridView1.Rows(z).Cells(3).Value.ToString.Length - 1) \ 35 + 1
                     Next
                     ' Only when every description fits on one line is the page filled with 20
                     ' lines; otherwise it takes 14.
