@@ -89,11 +89,16 @@ sqlerror:
     End Sub
 #End Region
     ''' <summary>
-    ''' The first line whose cell 6 equals "0" switches to exempt mode and stops the loop. ARTIVA
-    ''' ends at 0 only if no line matches. With an empty grid the loop never runs and the controls
-    ''' keep their previous state.
+    ''' ARTIVA starts at 0 with the extra controls hidden; the first line whose cell 6 equals "0"
+    ''' sets it to 1, shows them and stops the loop.
     ''' </summary>
     Private Sub controlloartiva()
+        ARTIVA = 0
+        ComboBox6.Enabled = True
+        ComboBox6.Visible = False
+        TextBox13.Visible = False
+        Label17.Visible = False
+        Label18.Visible = False
         For RowCounter As Integer = 0 To DataGridView1.RowCount - 1
             If DataGridView1.Rows(RowCounter).Cells(6).Value = "0" Then
                 'ci sono vendite esenti iva
@@ -104,13 +109,6 @@ sqlerror:
                 Label17.Visible = True
                 Label18.Visible = True
                 Exit For
-            Else
-                ARTIVA = 0
-                ComboBox6.Enabled = True
-                ComboBox6.Visible = False
-                TextBox13.Visible = False
-                Label17.Visible = False
-                Label18.Visible = False
             End If
         Next
 
