@@ -38,7 +38,7 @@ Partial Public Class zDelOrdinazione
         r.Read()
         righedafare = r(0)
         ' The grid gets one row per counted line.
-        DataGridView1.Rows.Add(righedafare)
+        If righedafare > 0 Then DataGridView1.Rows.Add(righedafare)
         r.Close()
 
         Dim ds As MySqlDataReader
