@@ -32,6 +32,7 @@ Partial Public Class zDelPreventivo
             PrintPreviewDialog1.Document.PrinterSettings.PrinterName = Principale.TextBox8.Text
         End If
         PrintPreviewDialog1.ShowDialog()
+        PrintPreviewDialog1.Dispose()
     End Sub
 
 
