@@ -233,6 +233,8 @@ Errorhandler:
 
 Errorhandler:
         If Err.Number <> 0 Then
+            If Not reader Is Nothing AndAlso Not reader.IsClosed Then reader.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             ' Notifica l'errore.
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & _
                    vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
