@@ -35,7 +35,7 @@ Partial Public Class zDelRicevutaFiscale
     Friend WithEvents TextBox6 As System.Windows.Forms.TextBox
 
     Private Sub riempidaticlienti()
-        ' Any error jumps to L0 and skips every later step, including closing the connection.
+        ' Any error jumps to L0 and skips every later step; L0 closes the readers and connection.
         On Error GoTo L0
 
         If objConnectionbis.State = ConnectionState.Closed Then
@@ -123,6 +123,10 @@ L0:
         If Err.Number <> 0 Then
             MsgBox("Unexpected error" & Str(Err.Number) + " in Form " & Me.Name.ToString & vbCrLf + "Contattare il Fornitore del Software per segnalare l'errore.")
             System.IO.File.AppendAllText(Application.StartupPath & "\Error.log", Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
+            If MyData IsNot Nothing AndAlso Not MyData.IsClosed Then MyData.Close()
+            If MyData1 IsNot Nothing AndAlso Not MyData1.IsClosed Then MyData1.Close()
+            If MyData2 IsNot Nothing AndAlso Not MyData2.IsClosed Then MyData2.Close()
+            If objConnectionbis.State <> ConnectionState.Closed Then objConnectionbis.Close()
         Else
             Exit Sub
         End If
