@@ -54,7 +54,7 @@ Partial Public Class zDelRicevutaFiscale
         Dim numrighe As Integer
         numrighe = scarico.Item(0)
         ' Rows are appended, never cleared here.
-        DataGridView1.Rows.Add(numrighe)
+        If numrighe > 0 Then DataGridView1.Rows.Add(numrighe)
         scarico.Close()
 
         sql = "SELECT * FROM ContenutoRicevutaFiscale WHERE Fattura=" & numerol & ""
@@ -86,7 +86,7 @@ Partial Public Class zDelRicevutaFiscale
             End If
             DataGridView1.Rows.Item(i).Cells(7).Value = scarico2.Item(7)
             totimporto = ((scarico2.Item(4) * scarico2.Item(5)) - scarico2.Item(7)) + (((scarico2.Item(4) * scarico2.Item(5)) - scarico2.Item(7)) * (scarico2.Item(6)))
-            If (Int(DataGridView1.Rows.Item(i).Cells(7).Value)) <> 0 Then
+            If DataGridView1.Rows.Item(i).Cells(7).Value <> 0 Then
                 totimporto = prezzo
                 totsconto = DataGridView1.Rows.Item(i).Cells(7).Value
                 quantita = DataGridView1.Rows.Item(i).Cells(1).Value
@@ -103,9 +103,8 @@ Partial Public Class zDelRicevutaFiscale
             Else
                 scontoart = IVA * 100
                 ' The gross unit price is rounded before it is multiplied by the quantity. With
-                ' price 10, VAT 22 and quantity 3: 12.20 * 3 = 36.60. A discount under 1 still
-                ' reaches this branch, because Int truncates it to 0, and it is taken off per
-                ' unit.
+                ' price 10, VAT 22 and quantity 3: 12.20 * 3 = 36.60. Only a line with no
+                ' discount reaches this branch.
                 DataGridView1.Rows.Item(i).Cells(8).Value = Math.Round(((prezzo + (prezzo * (scontoart / 100))) - DataGridView1.Rows.Item(i).Cells(7).Value), 2, MidpointRounding.AwayFromZero) * DataGridView1.Rows.Item(i).Cells(1).Value
             End If
 
@@ -156,6 +155,10 @@ Partial Public Class zDelRicevutaFiscale
 errGestisci:
 
         If Err.Number <> 0 Then
+            If scarico0 IsNot Nothing AndAlso Not scarico0.IsClosed Then scarico0.Close()
+            If scarico IsNot Nothing AndAlso Not scarico.IsClosed Then scarico.Close()
+            If scarico2 IsNot Nothing AndAlso Not scarico2.IsClosed Then scarico2.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
 
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim sFileName As String = Application.StartupPath & "\Error.log"
@@ -323,6 +326,7 @@ errGestisci:
         TextBox8.Text = scarico.Item(7).ToString
         TextBox9.Text = scarico.Item(8).ToString
         TextBox22.Text = scarico.Item(10).ToString
+        controlloradiobutton()
 
 
         ' This must stay after the text boxes are filled. Each change to TextBox20 or TextBox19
