@@ -59,6 +59,11 @@ funzioneInterna_Error:
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             IO.File.AppendAllText(Application.StartupPath & "\Error.log", Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
         End If
+        If objDataReader IsNot Nothing AndAlso Not objDataReader.IsClosed Then objDataReader.Close()
+        If objDataReader2 IsNot Nothing AndAlso Not objDataReader2.IsClosed Then objDataReader2.Close()
+        If (objConnection.State <> ConnectionState.Closed) Then
+            objConnection.Close()
+        End If
     End Sub
 
     ''' <summary>
@@ -111,6 +116,11 @@ funzioneInterna_Error:
         If (Err.Number <> 0) Then
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             IO.File.AppendAllText(Application.StartupPath & "\Error.log", Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
+        End If
+        If objDataReader IsNot Nothing AndAlso Not objDataReader.IsClosed Then objDataReader.Close()
+        If objDataReader2 IsNot Nothing AndAlso Not objDataReader2.IsClosed Then objDataReader2.Close()
+        If (objConnection.State <> ConnectionState.Closed) Then
+            objConnection.Close()
         End If
     End Sub
 
@@ -205,8 +215,11 @@ funzioneInterna_Error:
 
         ' The row must be inserted before the totals are updated, because aggiornatotali reads the
         ' last row of DataGridView1.
+        Dim righe As Integer = DataGridView1.Rows.Count
         inserisciriga()
-        aggiornatotali()
+        If DataGridView1.Rows.Count > righe Then
+            aggiornatotali()
+        End If
         Exit Sub
     End Sub
     ''' <summary>
@@ -247,6 +260,7 @@ funzioneInterna_Error:
         On Error GoTo funzioneInterna_Error
         ' Rows.Count - 1 below is the row added here only while the grid shows no blank new-row
         ' line at the end.
+        Dim righe As Integer = DataGridView1.Rows.Count
         DataGridView1.Rows.Add(1)
         Dim Zeri As Object
         ' With exactly one comma the price already has decimals. Otherwise ",00" is appended, so
@@ -297,6 +311,9 @@ funzioneInterna_Error:
         If (Err.Number <> 0) Then
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             IO.File.AppendAllText(Application.StartupPath & "\Error.log", Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
+        End If
+        If DataGridView1.Rows.Count > righe Then
+            DataGridView1.Rows.RemoveAt(DataGridView1.Rows.Count - 1)
         End If
     End Sub
 
