@@ -230,6 +230,7 @@ Err_Manager:
         ' Date and time parts are written without zero padding, so minute 5 appears as "5", not
         ' "05".
         System.IO.File.AppendAllText(appPath, Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbNewLine)
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
     End Sub
     '*****************************
     '  RIEMPI IL COMBOBOX CODICI
@@ -269,6 +270,7 @@ Err_Manager:
         MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
         Dim appPath As String = Application.StartupPath + "\Error.log"
         System.IO.File.AppendAllText(appPath, Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbNewLine)
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
     End Sub
     '************************************
     '  RIEMPI iva 1 2 3 e 4
@@ -334,5 +336,6 @@ Err_Manager:
         MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
         Dim appPath As String = Application.StartupPath + "\Error.log"
         System.IO.File.AppendAllText(appPath, Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbNewLine)
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
     End Sub
 End Class
