@@ -271,6 +271,7 @@ ErrorTrap:
             For i As Integer = 1 To 13
                 ' Cifra is filled from index 1 and index 0 stays unused. Every character must be a
                 ' digit for this conversion to give a number.
+                If textboxbb(i - 1) < "0"c Or textboxbb(i - 1) > "9"c Then Return 0
                 Cifra(i) = Int(textboxbb(i - 1).ToString)
             Next
             SommaDispari = Cifra(1) + Cifra(3) + Cifra(5) + Cifra(7) + Cifra(9) + Cifra(11)
@@ -306,6 +307,7 @@ ErrorTrap:
         Dim Indirizzo, SommaDispari, SommaPari, Contatore, Resto, RestoSP As Integer
         If textboxAA.Length = 12 Then
             For i As Integer = 1 To 12
+                If textboxAA(i - 1) < "0"c Or textboxAA(i - 1) > "9"c Then Return 0
                 Cifra(i) = Int(textboxAA(i - 1).ToString())
             Next
             SommaDispari = Cifra(1) + Cifra(3) + Cifra(5) + Cifra(7) + Cifra(9) + Cifra(11)
