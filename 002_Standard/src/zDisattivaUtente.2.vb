@@ -66,7 +66,7 @@ Public Class zDisattivaUtente
         ' c comes from the Count(*) query above, so the two queries must keep identical WHERE
         ' clauses, or rows get read past the end or left unlisted.
         For i = 0 To c - 1
-            objRs.Read()
+            If Not objRs.Read() Then Exit For
             ListBox1.Items.Add(objRs.Item(1) & " " & objRs.Item(2) & "    Ruolo : " & objRs.Item(4) & " ")
             ' Position i in ListBox1 and memo(i) refer to the same row; memo keeps column 0 (the
             ' ID) so Button1_Click can turn SelectedIndex back into an ID. Both the list and memo
@@ -108,6 +108,9 @@ Public Class zDisattivaUtente
 ' and Error.log in the startup folder gets day/month/year and hour:minute without padding, plus
 ' Erl and the description.
 errore:
+        If objDr IsNot Nothing AndAlso Not objDr.IsClosed Then objDr.Close()
+        If objRs IsNot Nothing AndAlso Not objRs.IsClosed Then objRs.Close()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
 
         If Err.Number <> 0 Then
             If objConnection.State = ConnectionState.Open Then objConnection.Close()
@@ -200,6 +203,8 @@ errore:
         End If
 
 errore:
+        If objRs IsNot Nothing AndAlso Not objRs.IsClosed Then objRs.Close()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
         If Err.Number <> 0 Then
             If objConnection.State = ConnectionState.Open Then objConnection.Close()
             strappo(0) = "Unexpected error"
