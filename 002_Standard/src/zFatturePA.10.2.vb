@@ -3,6 +3,8 @@ Partial Public Class zFatturePA
 
     Private Sub SalvaFtPA()
         If objConnection.State = System.Data.ConnectionState.Closed Then objConnection.Open()
+        Dim tr As MySql.Data.MySqlClient.MySqlTransaction = objConnection.BeginTransaction()
+        Try
         'RECUPERA ULTIMO DOC FT COLLEGATO ALL AFATTURA ELETTRONICA
         Dim Ks As Integer = 0
         Dim myReaderX As MySql.Data.MySqlClient.MySqlDataReader
@@ -34,7 +36,7 @@ Partial Public Class zFatturePA
             myCommand = New MySql.Data.MySqlClient.MySqlCommand(strSQL, objConnection)
             myDad7 = myCommand.ExecuteScalar
             'ULTIMO FATT
-            strSQL = "SELECT max(ID) FROM FattureElettroniche"
+            strSQL = "SELECT LAST_INSERT_ID()"
             mydc = New MySql.Data.MySqlClient.MySqlCommand(strSQL, objConnection)
             mdr = mydc.ExecuteReader()
             mdr.Read()
@@ -42,8 +44,8 @@ Partial Public Class zFatturePA
             mdr.Close()
             If objConnection.State = System.Data.ConnectionState.Closed Then objConnection.Open()
             strSQL = "INSERT INTO FattureElettronicheIntestazioneSalvaDT (IDFattura,IDPaese,IDCodice,ProgressivoInvio,FormatoTrasmissione,CodiceDestinatario,Telefono,Mail) VALUES "
-            strSQL = strSQL & "(" & AA & ",'" & ComboBox1.Text.Replace("'", "''") & "','" & TextBox3.Text.Replace("'", "''") & "','" & TextBox4.Text.Replace("'", "''") & "','" & TextBox5.Text.Replace("'", "''") & "','" & TextBox6.Text.Replace("'", "''") & "',"
-            strSQL = strSQL & "'" & TextBox7.Text.Replace("'", "''") & "','" & TextBox8.Text.Replace("'", "''") & "')"
+            strSQL = strSQL & "(" & AA & ",'" & ComboBox1.Text.Replace("\", "\\").Replace("'", "''") & "','" & TextBox3.Text.Replace("\", "\\").Replace("'", "''") & "','" & TextBox4.Text.Replace("\", "\\").Replace("'", "''") & "','" & TextBox5.Text.Replace("\", "\\").Replace("'", "''") & "','" & TextBox6.Text.Replace("\", "\\").Replace("'", "''") & "',"
+            strSQL = strSQL & "'" & TextBox7.Text.Replace("\", "\\").Replace("'", "''") & "','" & TextBox8.Text.Replace("\", "\\").Replace("'", "''") & "')"
             MyComd = New MySql.Data.MySqlClient.MySqlCommand(strSQL, objConnection)
             MyDad = MyComd.ExecuteScalar
             If objConnection.State = System.Data.ConnectionState.Closed Then objConnection.Open()
@@ -447,6 +449,9 @@ Partial Public Class zFatturePA
                 End If
             Next
         Next
+        tr.Commit()
+        Finally
         If objConnection.State = ConnectionState.Open Then objConnection.Close()
+        End Try
     End Sub
 End Class
