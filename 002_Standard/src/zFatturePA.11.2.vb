@@ -59,9 +59,9 @@ Partial Public Class zFatturePA
             l = ""
             ritenuta = ""
             ' Reads back the ID of the row just inserted. This relies on Numero, Anno and
-            ' Numerazione together finding that row; if several rows match, the first one returned
-            ' is used.
-            SQL = "SELECT ID FROM Fatture WHERE Numero=@Numero AND Anno=@Anno AND Numerazione=@Numerazione"
+            ' Numerazione together finding that row; if several rows match, the one with the
+            ' highest ID is used.
+            SQL = "SELECT ID FROM Fatture WHERE Numero=@Numero AND Anno=@Anno AND Numerazione=@Numerazione ORDER BY ID DESC LIMIT 1"
             Dim objComm As New MySqlCommand(SQL, objConnection)
             objComm.Parameters.AddWithValue("@Numero", n)
             objComm.Parameters.AddWithValue("@Anno", s)
@@ -173,6 +173,7 @@ Partial Public Class zFatturePA
                     ' culture. A dot culture would read the value wrongly.
                     aliquota_IvaExtra = DataGridView2.Item(12, j).Value.ToString.Replace(".", ",") / 100
                     'INIZIO REPERIMENTO DELL'ALIQUOTA IVA CONCESSIONARIO_____________________________
+                    NATURA = ""
                     For J2 = 0 To Me.DataGridView3.RowCount - 1 Step 1
                         If DataGridView3.Item(1, J2).Value = DataGridView2.Item(1, j).Value And DataGridView3.Item(2, J2).Value = DataGridView2.Item(3, j).Value Then
                             NATURA = DataGridView3.Item(4, J2).Value.ToString
@@ -213,7 +214,9 @@ Partial Public Class zFatturePA
                 End If
             Next
             Dim TRANS As Integer = 0
-            ' Whole-invoice adjustments use the same SC/MG sign rule. SCON is reset for each row.
+            ' Whole-invoice adjustments use the same SC/MG sign rule. SCON is reset for each row,
+            ' and SCONTOT sums all the rows.
+            Dim SCONTOT As Double = 0
             For j = 0 To DataGridView6.RowCount - 1 Step 1
                 Dim SCON As Double = 0
                 If DataGridView6.Item(1, j).Value = cp Then
@@ -224,7 +227,8 @@ Partial Public Class zFatturePA
                             SCON += DataGridView6.Item(4, j).Value.ToString.Replace(".", ",")
                     End Select
                     TRANS = 1
-                    PREZZOUNI = Math.Round(SCON, 2, MidpointRounding.AwayFromZero).ToString.Replace(".", ",")
+                    SCONTOT += SCON
+                    PREZZOUNI = Math.Round(SCONTOT, 2, MidpointRounding.AwayFromZero).ToString.Replace(".", ",")
                 End If
             Next
             ' The total adjustment is written as one line with quantity 1 and rate 0. Its amount
@@ -280,7 +284,7 @@ Partial Public Class zFatturePA
             Next
             'FINE INSERIMENTO DATI BENI
             'SCRIVO SU TABELLA01___________
-            Dim stampa3 As String = n & DataGridView1.Item(5, I).Value
+            Dim stampa3 As String = CStr(n)
             SQL = "INSERT INTO Table01 (CampoA1,CampoA2) VALUES (@CampoA1,@CampoA2)"
             Dim objInsert7 As New MySqlCommand(SQL, objConnection)
             objInsert7.Parameters.AddWithValue("@CampoA1", CStr(ultimonumero))
