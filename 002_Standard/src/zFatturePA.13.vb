@@ -12,6 +12,7 @@ Partial Public Class zFatturePA
     ''' </summary>
     Private Sub Button71_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button71.Click
         'calcolo del numero di pagine
+        If DataGridView23.CurrentRow Is Nothing Then Exit Sub
         Dim c As String = DataGridView23.Item(12, DataGridView23.CurrentRow.Index).Value.ToString
         ' Lines are counted by splitting on carriage returns only, so CR+LF text still gives one
         ' piece per line.
@@ -28,6 +29,7 @@ Partial Public Class zFatturePA
         End If
 
 
+        If PrintPreviewDialog1 IsNot Nothing Then PrintPreviewDialog1.Dispose()
         PrintPreviewDialog1 = New PrintPreviewDialog
         PrintPreviewDialog1.Document = PrintDocument1
 
@@ -43,6 +45,7 @@ Partial Public Class zFatturePA
     ''' Same as the column 12 preview, but uses column 13 and PrintDocument2.
     ''' </summary>
     Private Sub Button70_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button70.Click
+        If DataGridView23.CurrentRow Is Nothing Then Exit Sub
         Dim c As String = DataGridView23.Item(13, DataGridView23.CurrentRow.Index).Value.ToString
         Dim idat As String() = c.Split(vbCr)
         NumeroRighe = idat.GetLength(0)
@@ -53,6 +56,7 @@ Partial Public Class zFatturePA
             NumeroRighe = idat.GetLength(0)
             NumPagine = Int(1 + NumeroRighe / 43 - 0.01)
         End If
+        If PrintPreviewDialog1 IsNot Nothing Then PrintPreviewDialog1.Dispose()
         PrintPreviewDialog1 = New PrintPreviewDialog
         PrintPreviewDialog1.Document = PrintDocument2
 
