@@ -256,6 +256,7 @@ Partial Public Class zFatturePA
                 If DataGridView5.Item(1, K).Value = Contatore Then
 
                     Stringa = Stringa + Spazio + "Cassa Previdenziale" + vbCrLf
+                    Tipo = ""
                     Stringa &= Spazio & Spazio & "Tipologia: " & DataGridView5.Item(2, K).Value & Tipo & vbCrLf
                     Stringa &= Spazio & Spazio & "Importo: " & DataGridView5.Item(3, K).Value & vbCrLf
                     Stringa &= Spazio & Spazio & "Aliquota: " & DataGridView5.Item(4, K).Value & vbCrLf
@@ -532,9 +533,9 @@ Partial Public Class zFatturePA
                             Stringa = Stringa + Spazio + "Dati SAL" + vbCrLf
                             UNO = 1
                         End If
-                        Stringa &= Spazio & Spazio & "Riferimento Fase: " & DataGridView12.Item(1, Q).Value & vbCrLf
+                        Stringa &= Spazio & Spazio & "Riferimento Fase: " & DataGridView12.Item(2, Q).Value & vbCrLf
+                        Stringa = Stringa + vbCrLf
                     End If
-                    Stringa = Stringa + vbCrLf
                 Next
             End If
 
@@ -556,8 +557,8 @@ Partial Public Class zFatturePA
                         Stringa &= Spazio & Spazio & "Numero DDT: " & DataGridView13.Item(3, Q).Value & vbCrLf
                         Stringa &= Spazio & Spazio & "Data DDT: " & DataGridView13.Item(4, Q).Value & vbCrLf
                         Stringa &= Spazio & Spazio & "Riferimento Numero Linea: " & DataGridView13.Item(5, Q).Value & vbCrLf
+                        Stringa = Stringa + vbCrLf
                     End If
-                    Stringa = Stringa + vbCrLf
                 Next
             End If
 
@@ -666,12 +667,14 @@ Partial Public Class zFatturePA
             'Dati Riga del Documento
             '**********************************************************
 
+            Quanti = 0
             For Q = 0 To DataGridView2.RowCount - 1
                 ' Line rows are matched to the document by column 1. Column 3 holds the line
                 ' number, which links the article codes, discounts and other data rows to this
                 ' line.
                 If DataGridView2.Item(1, Q).Value = Contatore Then
-                    If DataGridView2.RowCount < 2 Then Stringa = Stringa + "Dati relativi alle linee di dettaglio della fornitura" + vbCrLf
+                    If Quanti = 0 Then Stringa = Stringa + "Dati relativi alle linee di dettaglio della fornitura" + vbCrLf
+                    Quanti = 1
                     Stringa &= Spazio & "Nr. Linea: " & DataGridView2.Item(3, Q).Value & vbCrLf
                     Stringa &= Spazio & Spazio & "Descrizione bene/servizio: " & DataGridView2.Item(5, Q).Value & vbCrLf
                     For R = 0 To DataGridView3.RowCount - 1
@@ -739,7 +742,6 @@ Partial Public Class zFatturePA
                     If DataGridView2.Item(12, Q).Value = "0.00" Then Stringa &= Spazio & Spazio & "Natura : " & DataGridView2.Item(14, Q).Value & vbCrLf
                     If DataGridView2.Item(13, Q).Value <> "" Then Stringa &= Spazio & Spazio & "Ritenuta : " & DataGridView2.Item(13, Q).Value & vbCrLf
                     If DataGridView2.Item(15, Q).Value <> "" Then Stringa &= Spazio & Spazio & "Riferimento Amministrazione: " & DataGridView2.Item(15, Q).Value & vbCrLf
-                End If
                 Stringa = Stringa + vbCrLf
 
                 '**********************************************************
@@ -762,6 +764,7 @@ Partial Public Class zFatturePA
                             If DataGridView18.Item(6, S).Value <> "AAAA-MM-GG" Then Stringa &= Spazio & Spazio & Spazio & "Riferimento Data: " & DataGridView18.Item(6, S).Value & vbCrLf
                         End If
                     Next
+                End If
                 End If
                 UNO = 0
             Next
@@ -792,11 +795,11 @@ Partial Public Class zFatturePA
                         ' document key and the same line number. SC subtracts its amount and
                         ' anything else adds it. Quanti is 0 when no row matched and otherwise
                         ' remembers the type of the last one: 1 for SC, 2 for the rest.
-                        TotaleLinea = DataGridView2.Item(20, Q).Value
+                        TotaleLinea = Double.Parse(DataGridView2.Item(20, Q).Value.ToString(), System.Globalization.CultureInfo.InvariantCulture)
                         TotaleImponibile2 = 0
                         For R = 0 To DataGridView16.RowCount - 1
                             If DataGridView2.Item(1, Q).Value = DataGridView16.Item(1, R).Value And DataGridView2.Item(3, Q).Value = DataGridView16.Item(2, R).Value Then
-                                TotaleImponibile = DataGridView16.Item(5, R).Value
+                                TotaleImponibile = Double.Parse(DataGridView16.Item(5, R).Value.ToString(), System.Globalization.CultureInfo.InvariantCulture)
                                 If DataGridView16.Item(3, R).Value = "SC" Then
                                     Quanti = 1
                                     TotaleLinea = TotaleLinea - TotaleImponibile
@@ -826,7 +829,7 @@ Partial Public Class zFatturePA
                             ' columns are concatenated unquoted as they stand in the grid, so they
                             ' must already hold plain numbers with "." as the decimal separator.
                             Stringa1 = NumeroConDecimali(TotaleLinea.ToString().Replace(",", "."))
-                            TotaleImposta = TotaleLinea / 100 * DataGridView2.Item(12, Q).Value
+                            TotaleImposta = TotaleLinea / 100 * Double.Parse(DataGridView2.Item(12, Q).Value.ToString(), System.Globalization.CultureInfo.InvariantCulture)
                             Stringa2 = NumeroConDecimali(TotaleImposta.ToString().Replace(",", "."))
                             ' The text values (Natura, EsigibilitaIVA, RifNormativa) are enclosed
                             ' in single quotes with any apostrophe doubled, so a value such as a
@@ -936,6 +939,7 @@ Partial Public Class zFatturePA
                                     objReader4.Read()
                                     If objReader4.Item(0) <> "" Then
                                         If objReader4.Item(0) = "I" Then Tipo = " (esigibilità immediata)" Else Tipo = " (esigibilità differita)"
+                                        If objReader4.Item(0) = "S" Then Tipo = " (scissione dei pagamenti)"
                                         Stringa &= Spazio & "Esigibilità IVA: " & objReader4.Item(0) & Tipo & vbCrLf
                                     End If
                                     If objReader4.Item(1) <> "" Then Stringa &= Spazio & "Riferimento normativo: " & objReader4.Item(1) & vbCrLf
@@ -991,7 +995,7 @@ Partial Public Class zFatturePA
                         Stringa &= Spazio & "Data scadenza pagamento: " & DataGridView21.Item(7, Q).Value & vbCrLf
                         Stringa &= Spazio & "Importo pagamento: " & DataGridView21.Item(8, Q).Value & vbCrLf
                         If DataGridView21.Item(9, Q).Value <> "" Then Stringa &= Spazio & "Codice ufficio postale: " & DataGridView21.Item(9, Q).Value & vbCrLf
-                        If DataGridView21.Item(4, Q).Value <> "MP01" Or DataGridView21.Item(4, Q).Value <> "MP16" Then
+                        If DataGridView21.Item(4, Q).Value <> "MP01" And DataGridView21.Item(4, Q).Value <> "MP16" Then
                             Stringa &= Spazio & "Cognome quietanza: " & DataGridView21.Item(10, Q).Value & vbCrLf
                             Stringa &= Spazio & "Nome quietanza: " & DataGridView21.Item(11, Q).Value & vbCrLf
                             Stringa &= Spazio & "CFquietanza: " & DataGridView21.Item(12, Q).Value & vbCrLf
