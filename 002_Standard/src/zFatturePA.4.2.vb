@@ -64,7 +64,7 @@ Partial Public Class zFatturePA
         ' The radio button picks company name or personal name. Exactly one of the two forms is
         ' written.
         If RadioButton1.Checked = True Then
-            StringaTemp = StringaTemp & VARIndent & VARIndent & VARIndent & VARIndent & VARIndent & "<Denominazione>" & TextBox13.Text & "</Denominazione>" & vbCrLf
+            StringaTemp = StringaTemp & VARIndent & VARIndent & VARIndent & VARIndent & VARIndent & "<Denominazione>" & System.Security.SecurityElement.Escape(TextBox13.Text) & "</Denominazione>" & vbCrLf
         Else
             StringaTemp = StringaTemp & VARIndent & VARIndent & VARIndent & VARIndent & VARIndent & "<Nome>" & TextBox14.Text & "</Nome>" & vbCrLf
             StringaTemp = StringaTemp & VARIndent & VARIndent & VARIndent & VARIndent & VARIndent & "<Cognome>" & TextBox15.Text & "</Cognome>" & vbCrLf
@@ -166,7 +166,7 @@ Partial Public Class zFatturePA
             End If
             StringaTemp = StringaTemp & VARIndent & VARIndent & VARIndent & VARIndent & "<Anagrafica>" & vbCrLf
             If RadioButton3.Checked = True Then
-                StringaTemp = StringaTemp & VARIndent & VARIndent & VARIndent & VARIndent & VARIndent & "<Denominazione>" & TextBox45.Text & "</Denominazione>" & vbCrLf
+                StringaTemp = StringaTemp & VARIndent & VARIndent & VARIndent & VARIndent & VARIndent & "<Denominazione>" & System.Security.SecurityElement.Escape(TextBox45.Text) & "</Denominazione>" & vbCrLf
             Else
                 StringaTemp = StringaTemp & VARIndent & VARIndent & VARIndent & VARIndent & VARIndent & "<Nome>" & TextBox46.Text & "</Nome>" & vbCrLf
                 StringaTemp = StringaTemp & VARIndent & VARIndent & VARIndent & VARIndent & VARIndent & "<Cognome>" & TextBox47.Text & "</Cognome>" & vbCrLf
@@ -195,7 +195,7 @@ Partial Public Class zFatturePA
         End If
         StringaTemp = StringaTemp & VARIndent & VARIndent & VARIndent & VARIndent & "<Anagrafica>" & vbCrLf
         If RadioButton5.Checked = True Then
-            StringaTemp = StringaTemp & VARIndent & VARIndent & VARIndent & VARIndent & VARIndent & "<Denominazione>" & TextBox54.Text & "</Denominazione>" & vbCrLf
+            StringaTemp = StringaTemp & VARIndent & VARIndent & VARIndent & VARIndent & VARIndent & "<Denominazione>" & System.Security.SecurityElement.Escape(TextBox54.Text) & "</Denominazione>" & vbCrLf
         Else
             StringaTemp = StringaTemp & VARIndent & VARIndent & VARIndent & VARIndent & VARIndent & "<Nome>" & TextBox53.Text & "</Nome>" & vbCrLf
             StringaTemp = StringaTemp & VARIndent & VARIndent & VARIndent & VARIndent & VARIndent & "<Cognome>" & TextBox52.Text & "</Cognome>" & vbCrLf
@@ -234,7 +234,7 @@ Partial Public Class zFatturePA
             End If
             StringaTemp = StringaTemp & VARIndent & VARIndent & VARIndent & VARIndent & "<Anagrafica>" & vbCrLf
             If RadioButton7.Checked = True Then
-                StringaTemp = StringaTemp & VARIndent & VARIndent & VARIndent & VARIndent & VARIndent & "<Denominazione>" & TextBox68.Text & "</Denominazione>" & vbCrLf
+                StringaTemp = StringaTemp & VARIndent & VARIndent & VARIndent & VARIndent & VARIndent & "<Denominazione>" & System.Security.SecurityElement.Escape(TextBox68.Text) & "</Denominazione>" & vbCrLf
             Else
                 StringaTemp = StringaTemp & VARIndent & VARIndent & VARIndent & VARIndent & VARIndent & "<Nome>" & TextBox67.Text & "</Nome>" & vbCrLf
                 StringaTemp = StringaTemp & VARIndent & VARIndent & VARIndent & VARIndent & VARIndent & "<Cognome>" & TextBox66.Text & "</Cognome>" & vbCrLf
@@ -363,7 +363,7 @@ Partial Public Class zFatturePA
             End If
 
             If DataGridView1.Item(15, i1).Value <> "" Then
-                StringaTemp = StringaTemp & VARIndent & VARIndent & VARIndent & VARIndent & "<Art.73>" & vbCrLf
+                StringaTemp = StringaTemp & VARIndent & VARIndent & VARIndent & VARIndent & "<Art73>" & DataGridView1.Item(15, i1).Value & "</Art73>" & vbCrLf
             End If
 
             StringaTemp = StringaTemp & VARIndent & VARIndent & VARIndent & "</DatiGeneraliDocumento>" & vbCrLf
@@ -379,7 +379,7 @@ Partial Public Class zFatturePA
                 VARCUP = ""
                 VARCIG = ""
                 For i4 = 0 To DataGridView7.RowCount - 1
-                    If DataGridView7.Item(1, i4).Value = i Then
+                    If DataGridView7.Item(1, i4).Value = i AndAlso PrimaRigaDocumento(DataGridView7, i4) Then
                         StringaTemp = StringaTemp & VARIndent & VARIndent & VARIndent & VARIndent & "<DatiOrdineAcquisto>" & vbCrLf
                         VARNumDocumento = DataGridView7.Item(3, i4).Value
                         VARData = DataGridView7.Item(4, i4).Value
@@ -387,10 +387,10 @@ Partial Public Class zFatturePA
                         VARCUP = DataGridView7.Item(6, i4).Value
                         VARCIG = DataGridView7.Item(7, i4).Value
 
-                        ' This collects the line number of every row in the grid whose document id
-                        ' equals this one. This inner scan does not test the invoice key.
+                        ' This collects the line number of every row of this invoice whose document
+                        ' id equals this one.
                         For i5 = 0 To DataGridView7.RowCount - 1
-                            If DataGridView7.Item(3, i5).Value = VARNumDocumento Then
+                            If DataGridView7.Item(3, i5).Value = VARNumDocumento And DataGridView7.Item(1, i5).Value = i Then
                                 StringaTemp = StringaTemp & VARIndent & VARIndent & VARIndent & VARIndent & VARIndent & "<RiferimentoNumeroLinea>" & DataGridView7.Item(2, i5).Value & "</RiferimentoNumeroLinea>" & vbCrLf
                             End If
                         Next
@@ -419,7 +419,7 @@ Partial Public Class zFatturePA
                 VARCUP = ""
                 VARCIG = ""
                 For i4 = 0 To DataGridView8.RowCount - 1
-                    If DataGridView8.Item(1, i4).Value = i Then
+                    If DataGridView8.Item(1, i4).Value = i AndAlso PrimaRigaDocumento(DataGridView8, i4) Then
                         StringaTemp = StringaTemp & VARIndent & VARIndent & VARIndent & VARIndent & "<DatiContratto>" & vbCrLf
                         VARNumDocumento = DataGridView8.Item(3, i4).Value
                         VARData = DataGridView8.Item(4, i4).Value
@@ -428,7 +428,7 @@ Partial Public Class zFatturePA
                         VARCIG = DataGridView8.Item(7, i4).Value
 
                         For i5 = 0 To DataGridView8.RowCount - 1
-                            If DataGridView8.Item(3, i5).Value = VARNumDocumento Then
+                            If DataGridView8.Item(3, i5).Value = VARNumDocumento And DataGridView8.Item(1, i5).Value = i Then
                                 StringaTemp = StringaTemp & VARIndent & VARIndent & VARIndent & VARIndent & VARIndent & "<RiferimentoNumeroLinea>" & DataGridView8.Item(2, i5).Value & "</RiferimentoNumeroLinea>" & vbCrLf
                             End If
                         Next
@@ -455,7 +455,7 @@ Partial Public Class zFatturePA
                 VARCUP = ""
                 VARCIG = ""
                 For i4 = 0 To DataGridView9.RowCount - 1
-                    If DataGridView9.Item(1, i4).Value = i Then
+                    If DataGridView9.Item(1, i4).Value = i AndAlso PrimaRigaDocumento(DataGridView9, i4) Then
                         StringaTemp = StringaTemp & VARIndent & VARIndent & VARIndent & VARIndent & "<DatiConvenzione>" & vbCrLf
                         VARNumDocumento = DataGridView9.Item(3, i4).Value
                         VARData = DataGridView9.Item(4, i4).Value
@@ -464,7 +464,7 @@ Partial Public Class zFatturePA
                         VARCIG = DataGridView9.Item(7, i4).Value
 
                         For i5 = 0 To DataGridView9.RowCount - 1
-                            If DataGridView9.Item(3, i5).Value = VARNumDocumento Then
+                            If DataGridView9.Item(3, i5).Value = VARNumDocumento And DataGridView9.Item(1, i5).Value = i Then
                                 StringaTemp = StringaTemp & VARIndent & VARIndent & VARIndent & VARIndent & VARIndent & "<RiferimentoNumeroLinea>" & DataGridView9.Item(2, i5).Value & "</RiferimentoNumeroLinea>" & vbCrLf
                             End If
                         Next
@@ -491,7 +491,7 @@ Partial Public Class zFatturePA
                 VARCUP = ""
                 VARCIG = ""
                 For i4 = 0 To DataGridView10.RowCount - 1
-                    If DataGridView10.Item(1, i4).Value = i Then
+                    If DataGridView10.Item(1, i4).Value = i AndAlso PrimaRigaDocumento(DataGridView10, i4) Then
                         StringaTemp = StringaTemp & VARIndent & VARIndent & VARIndent & VARIndent & "<DatiRicezione>" & vbCrLf
                         VARNumDocumento = DataGridView10.Item(3, i4).Value
                         VARData = DataGridView10.Item(4, i4).Value
@@ -500,7 +500,7 @@ Partial Public Class zFatturePA
                         VARCIG = DataGridView10.Item(7, i4).Value
 
                         For i5 = 0 To DataGridView10.RowCount - 1
-                            If DataGridView10.Item(3, i5).Value = VARNumDocumento Then
+                            If DataGridView10.Item(3, i5).Value = VARNumDocumento And DataGridView10.Item(1, i5).Value = i Then
                                 StringaTemp = StringaTemp & VARIndent & VARIndent & VARIndent & VARIndent & VARIndent & "<RiferimentoNumeroLinea>" & DataGridView10.Item(2, i5).Value & "</RiferimentoNumeroLinea>" & vbCrLf
                             End If
                         Next
@@ -527,7 +527,7 @@ Partial Public Class zFatturePA
                 VARCUP = ""
                 VARCIG = ""
                 For i4 = 0 To DataGridView11.RowCount - 1
-                    If DataGridView11.Item(1, i4).Value = i Then
+                    If DataGridView11.Item(1, i4).Value = i AndAlso PrimaRigaDocumento(DataGridView11, i4) Then
                         StringaTemp = StringaTemp & VARIndent & VARIndent & VARIndent & VARIndent & "<DatiFattureCollegate>" & vbCrLf
                         VARNumDocumento = DataGridView11.Item(3, i4).Value
                         VARData = DataGridView11.Item(4, i4).Value
@@ -536,7 +536,7 @@ Partial Public Class zFatturePA
                         VARCIG = DataGridView11.Item(7, i4).Value
 
                         For i5 = 0 To DataGridView11.RowCount - 1
-                            If DataGridView11.Item(3, i5).Value = VARNumDocumento Then
+                            If DataGridView11.Item(3, i5).Value = VARNumDocumento And DataGridView11.Item(1, i5).Value = i Then
                                 StringaTemp = StringaTemp & VARIndent & VARIndent & VARIndent & VARIndent & VARIndent & "<RiferimentoNumeroLinea>" & DataGridView11.Item(2, i5).Value & "</RiferimentoNumeroLinea>" & vbCrLf
                             End If
                         Next
@@ -559,7 +559,7 @@ Partial Public Class zFatturePA
                 For i4 = 0 To DataGridView12.RowCount - 1
                     If DataGridView12.Item(1, i4).Value = i Then
                         StringaTemp = StringaTemp & VARIndent & VARIndent & VARIndent & VARIndent & "<DatiSAL>" & vbCrLf
-                        StringaTemp = StringaTemp & VARIndent & VARIndent & VARIndent & VARIndent & VARIndent & "<RiferimentoFase>" & DataGridView12.Item(1, i4).Value & "</RiferimentoFase>" & vbCrLf
+                        StringaTemp = StringaTemp & VARIndent & VARIndent & VARIndent & VARIndent & VARIndent & "<RiferimentoFase>" & DataGridView12.Item(2, i4).Value & "</RiferimentoFase>" & vbCrLf
                         StringaTemp = StringaTemp & VARIndent & VARIndent & VARIndent & VARIndent & "</DatiSAL>" & vbCrLf
 
                     End If
@@ -601,7 +601,7 @@ Partial Public Class zFatturePA
                         If DataGridView14.Item(5, i4).Value <> "" Then StringaTemp = StringaTemp & VARIndent & VARIndent & VARIndent & VARIndent & VARIndent & VARIndent & "<CodiceFiscale>" & DataGridView14.Item(5, i4).Value & "</CodiceFiscale>" & vbCrLf
                         StringaTemp = StringaTemp & VARIndent & VARIndent & VARIndent & VARIndent & VARIndent & VARIndent & "<Anagrafica>" & vbCrLf
                         If DataGridView14.Item(6, i4).Value <> "" Then
-                            StringaTemp = StringaTemp & VARIndent & VARIndent & VARIndent & VARIndent & VARIndent & VARIndent & "<Denominazione>" & DataGridView14.Item(6, i4).Value & "</Denominazione>" & vbCrLf
+                            StringaTemp = StringaTemp & VARIndent & VARIndent & VARIndent & VARIndent & VARIndent & VARIndent & "<Denominazione>" & System.Security.SecurityElement.Escape(DataGridView14.Item(6, i4).Value) & "</Denominazione>" & vbCrLf
                         Else
                             StringaTemp = StringaTemp & VARIndent & VARIndent & VARIndent & VARIndent & VARIndent & VARIndent & "<Nome>" & DataGridView14.Item(7, i4).Value & "</Nome>" & vbCrLf
                             StringaTemp = StringaTemp & VARIndent & VARIndent & VARIndent & VARIndent & VARIndent & VARIndent & "<Cognome>" & DataGridView14.Item(8, i4).Value & "</Cognome>" & vbCrLf
@@ -615,7 +615,7 @@ Partial Public Class zFatturePA
                         If DataGridView14.Item(12, i4).Value <> "" Then StringaTemp = StringaTemp & VARIndent & VARIndent & VARIndent & VARIndent & VARIndent & "<MezzoTrasporto>" & DataGridView14.Item(12, i4).Value & "</MezzoTrasporto>" & vbCrLf
                         If DataGridView14.Item(13, i4).Value <> "" Then StringaTemp = StringaTemp & VARIndent & VARIndent & VARIndent & VARIndent & VARIndent & "<CausaleTrasporto>" & DataGridView14.Item(13, i4).Value & "</CausaleTrasporto>" & vbCrLf
                         If DataGridView14.Item(14, i4).Value <> "" Then StringaTemp = StringaTemp & VARIndent & VARIndent & VARIndent & VARIndent & VARIndent & "<NumeroColli>" & DataGridView14.Item(14, i4).Value & "</NumeroColli>" & vbCrLf
-                        If DataGridView14.Item(15, i4).Value <> "" Then StringaTemp = StringaTemp & VARIndent & VARIndent & VARIndent & VARIndent & VARIndent & "<Descrizione>" & DataGridView14.Item(15, i4).Value & "</Descrizione>" & vbCrLf
+                        If DataGridView14.Item(15, i4).Value <> "" Then StringaTemp = StringaTemp & VARIndent & VARIndent & VARIndent & VARIndent & VARIndent & "<Descrizione>" & System.Security.SecurityElement.Escape(DataGridView14.Item(15, i4).Value) & "</Descrizione>" & vbCrLf
                         If DataGridView14.Item(16, i4).Value <> "" Then StringaTemp = StringaTemp & VARIndent & VARIndent & VARIndent & VARIndent & VARIndent & "<UnitaMisuraPeso>" & DataGridView14.Item(16, i4).Value & "</UnitaMisuraPeso>" & vbCrLf
                         If DataGridView14.Item(17, i4).Value <> "" Then StringaTemp = StringaTemp & VARIndent & VARIndent & VARIndent & VARIndent & VARIndent & "<PesoLordo>" & DataGridView14.Item(17, i4).Value & "</PesoLordo>" & vbCrLf
                         If DataGridView14.Item(18, i4).Value <> "" Then StringaTemp = StringaTemp & VARIndent & VARIndent & VARIndent & VARIndent & VARIndent & "<PesoNetto>" & DataGridView14.Item(18, i4).Value & "</PesoNetto>" & vbCrLf
@@ -677,7 +677,7 @@ Partial Public Class zFatturePA
 
                     StringaTemp = StringaTemp & VARIndent & VARIndent & VARIndent & "<DettaglioLinee>" & vbCrLf
                     StringaTemp = StringaTemp & VARIndent & VARIndent & VARIndent & VARIndent & "<NumeroLinea>" & DataGridView2.Item(3, i4).Value & "</NumeroLinea>" & vbCrLf
-                    StringaTemp = StringaTemp & VARIndent & VARIndent & VARIndent & VARIndent & "<Descrizione>" & DataGridView2.Item(5, i4).Value & "</Descrizione>" & vbCrLf
+                    StringaTemp = StringaTemp & VARIndent & VARIndent & VARIndent & VARIndent & "<Descrizione>" & System.Security.SecurityElement.Escape(DataGridView2.Item(5, i4).Value) & "</Descrizione>" & vbCrLf
 
                     For i5 = 0 To DataGridView3.RowCount - 1
                         ' Each article-code row is written only when both the invoice key and the
@@ -821,7 +821,7 @@ Partial Public Class zFatturePA
                         ImportoScontoMaggiorazione = 0
                         ' ImportoTotale starts from the taxable amount stored in column 20 and is
                         ' then adjusted by the line's discount and surcharge rows.
-                        ImportoTotale = DataGridView2.Item(20, indiceRiga).Value
+                        ImportoTotale = Double.Parse(DataGridView2.Item(20, indiceRiga).Value.ToString(), System.Globalization.CultureInfo.InvariantCulture)
                         ValoreScontoMaggiorazione = 0
                         For i3 = 0 To DataGridView16.RowCount - 1
                             ' Every matching row of DataGridView16 changes the total, applied one
@@ -830,7 +830,7 @@ Partial Public Class zFatturePA
                             If DataGridView2.Item(1, indiceRiga).Value = DataGridView16.Item(1, i3).Value And DataGridView2.Item(3, indiceRiga).Value = DataGridView16.Item(2, i3).Value Then
 
                                 'SCONTO    MAGGIORAZIONE
-                                ImportoScontoMaggiorazione = DataGridView16.Item(5, i3).Value
+                                ImportoScontoMaggiorazione = Double.Parse(DataGridView16.Item(5, i3).Value.ToString(), System.Globalization.CultureInfo.InvariantCulture)
                                 If DataGridView16.Item(3, i3).Value = "SC" Then
                                     UNO = 1
                                     ImportoTotale = ImportoTotale - ImportoScontoMaggiorazione
@@ -869,7 +869,7 @@ Partial Public Class zFatturePA
                             ' numbers with a dot decimal. An empty cell in a numeric column leaves
                             ' a gap in the VALUES list and the INSERT fails.
                             ImponibileNetto = NumeroConDecimali(ImportoTotale.ToString.Replace(",", "."))
-                            Imposta = (ImportoTotale / 100) * DataGridView2.Item(12, indiceRiga).Value
+                            Imposta = (ImportoTotale / 100) * Double.Parse(DataGridView2.Item(12, indiceRiga).Value.ToString(), System.Globalization.CultureInfo.InvariantCulture)
                             ImpostaStringa = NumeroConDecimali(Imposta.ToString.Replace(",", "."))
                             ' Text columns are wrapped in single quotes with embedded quotes
                             ' doubled. A Natura of O'X is written as 'O''X'.
@@ -969,8 +969,8 @@ Partial Public Class zFatturePA
 
                     obRec3 = objCmd3.ExecuteReader()
 
-                    ' Each pass writes one DatiRiepilogo wrapper and advances the distinct-rate
-                    ' reader by exactly one row.
+                    ' Each pass writes one DatiRiepilogo wrapper (one per Natura for rate 0) and
+                    ' advances the distinct-rate reader by exactly one row.
                     For i14 = 0 To NumeroAliquoteRiepilogoNonImponibile_Imponibile - 1
 
                         StringaTemp = StringaTemp & VARIndent & VARIndent & VARIndent & "<DatiRiepilogo>" & vbCrLf
@@ -1010,7 +1010,7 @@ Partial Public Class zFatturePA
                             End If
 
                             StringaTemp = StringaTemp & VARIndent & VARIndent & VARIndent & VARIndent & "<ImponibileImporto>" & NumeroConDecimali(obRec2.Item(2)) & "</ImponibileImporto>" & vbCrLf
-                            StringaTemp = StringaTemp & VARIndent & VARIndent & VARIndent & VARIndent & "<Imposta>" & NumeroConDecimali((obRec2.Item(3) - ((ValoreAliquota / 100) * obRec3.Item(0)))) & "</Imposta>" & vbCrLf
+                            StringaTemp = StringaTemp & VARIndent & VARIndent & VARIndent & VARIndent & "<Imposta>" & NumeroConDecimali(obRec2.Item(3)) & "</Imposta>" & vbCrLf
 
                             'ESIGIBILITA' E RIFERIMENTO NORMATIVO
 
@@ -1060,6 +1060,7 @@ Partial Public Class zFatturePA
 
                                 For i5 = 0 To NumeroRecordNonImponibile - 1
                                     obRec3I.Read()
+                                    If i5 > 0 Then StringaTemp = StringaTemp & VARIndent & VARIndent & VARIndent & "</DatiRiepilogo>" & vbCrLf & VARIndent & VARIndent & VARIndent & "<DatiRiepilogo>" & vbCrLf
                                     Dim strSQL2 As Object
 
                                     ' The Natura code is quote-doubled before it goes into the
@@ -1154,7 +1155,7 @@ Partial Public Class zFatturePA
                         ' dot before it is written.
                         StringaTemp = StringaTemp & VARIndent & VARIndent & VARIndent & "<ImportoPagamento>" & DataGridView21.Item(8, i6).Value.ToString.Replace(",", ".") & "</ImportoPagamento>" & vbCrLf
                         If DataGridView21.Item(9, i6).Value <> "" Then StringaTemp = StringaTemp & VARIndent & VARIndent & VARIndent & "<CodUfficioPostale>" & DataGridView21.Item(9, i6).Value & "</CodUfficioPostale>" & vbCrLf
-                        If DataGridView21.Item(4, i6).Value <> "MP01" Or DataGridView21.Item(4, i6).Value <> "MP16" Then
+                        If DataGridView21.Item(4, i6).Value <> "MP01" And DataGridView21.Item(4, i6).Value <> "MP16" Then
                             If DataGridView21.Item(10, i6).Value <> "" Then StringaTemp = StringaTemp & VARIndent & VARIndent & VARIndent & "<CognomeQuietanza>" & DataGridView21.Item(10, i6).Value & "</CognomeQuietanza>" & vbCrLf
                             If DataGridView21.Item(11, i6).Value <> "" Then StringaTemp = StringaTemp & VARIndent & VARIndent & VARIndent & "<NomeQuietanza>" & DataGridView21.Item(11, i6).Value & "</NomeQuietanza>" & vbCrLf
                             If DataGridView21.Item(12, i6).Value <> "" Then StringaTemp = StringaTemp & VARIndent & VARIndent & VARIndent & "<CFquietanza>" & DataGridView21.Item(12, i6).Value & "</CFquietanza>" & vbCrLf
@@ -1214,5 +1215,12 @@ Partial Public Class zFatturePA
 
 
     End Sub
+
+    Private Function PrimaRigaDocumento(ByVal Griglia As System.Windows.Forms.DataGridView, ByVal Riga As Integer) As Boolean
+        For r As Integer = 0 To Riga - 1
+            If Griglia.Item(1, r).Value = Griglia.Item(1, Riga).Value And Griglia.Item(3, r).Value = Griglia.Item(3, Riga).Value Then Return False
+        Next
+        Return True
+    End Function
 
 End Class
