@@ -421,14 +421,14 @@ Partial Public Class zFatturePA
                 selezionata = ComboBox24.Text
                 ComboBox24.Items.Clear()
                 For j = 0 To DataGridView4.RowCount - 1
-                    ComboBox24.Items.Add(DataGridView4.Item(1, j).Value)
+                    If j <> DataGridView4.CurrentRow.Index Then ComboBox24.Items.Add(DataGridView4.Item(1, j).Value)
                 Next
-                ComboBox24.SelectedItem = selezionata
+                ComboBox24.SelectedIndex = ComboBox24.FindStringExact(selezionata)
             Else
                 precedente = ComboBox24.Text
                 ComboBox24.Items.Clear()
                 For k = 0 To DataGridView4.RowCount - 1
-                    ComboBox24.Items.Add(DataGridView4.Item(1, k).Value)
+                    If k <> DataGridView4.CurrentRow.Index Then ComboBox24.Items.Add(DataGridView4.Item(1, k).Value)
                 Next
                 ' The removed invoice was the selected one, so TextBox41 is emptied first. The new
                 ' selection below is then taken without a confirmation prompt.
@@ -487,7 +487,7 @@ Partial Public Class zFatturePA
                 If MsgBox("Attenzione!!!" & Chr(13) + Chr(10) & "Cambiando la fattura selezionata si perderanno" & Chr(13) & Chr(10) & "i dati non inseriti della precedente fattura selezionata." & Chr(13) + Chr(10) & "Continuare?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                     TextBox41.Text = ComboBox24.Text
                 Else
-                    ComboBox24.SelectedItem = TextBox41.Text
+                    ComboBox24.SelectedIndex = ComboBox24.FindStringExact(TextBox41.Text)
                 End If
             End If
         End If
@@ -625,10 +625,10 @@ Partial Public Class zFatturePA
     End Sub
 
     ''' <summary>
-    ''' This runs when the pointer leaves the box, not when focus does, so it can run while the user
-    ''' is still typing.
+    ''' This runs when focus leaves the box, so the value is normalised once the user has finished
+    ''' typing.
     ''' </summary>
-    Private Sub TextBox90_MouseLeave(sender As Object, e As EventArgs) Handles TextBox90.MouseLeave
+    Private Sub TextBox90_MouseLeave(sender As Object, e As EventArgs) Handles TextBox90.Leave
         TextBox90.Text = NumeroConDecimali(TextBox90.Text)
     End Sub
 
