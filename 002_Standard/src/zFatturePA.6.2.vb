@@ -110,9 +110,9 @@ Partial Public Class zFatturePA
     End Sub
     Private Sub DataGridView1_CellMouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellMouseEventArgs) Handles DataGridView1.CellMouseDown
         '***** DATA_GRID_VIEW:DataGridView1
-        If e.Button = MouseButtons.Right Then
-            If MsgBox("ATTENZIONE!!!" & vbCrLf & "Eliminare i Dati generali della fattura ID=" & DataGridView1.Item(1, DataGridView1.CurrentRow.Index).Value & "?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
-                DataGridView1.Rows.RemoveAt(DataGridView1.CurrentRow.Index)
+        If e.Button = MouseButtons.Right AndAlso e.RowIndex >= 0 Then
+            If MsgBox("ATTENZIONE!!!" & vbCrLf & "Eliminare i Dati generali della fattura ID=" & DataGridView1.Item(1, e.RowIndex).Value & "?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
+                DataGridView1.Rows.RemoveAt(e.RowIndex)
             End If
         End If
     End Sub
@@ -206,9 +206,9 @@ Partial Public Class zFatturePA
     End Sub
     Private Sub DataGridView6_CellMouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellMouseEventArgs) Handles DataGridView6.CellMouseDown
         '***** DATA_GRID_VIEW:DataGridView6
-        If e.Button = MouseButtons.Right Then
-            If MsgBox("ATTENZIONE!!!" & vbCrLf & "Eliminare lo Sconto/Maggiorazione dei Dati Generali ID_Riga " & DataGridView6.Item(0, DataGridView6.CurrentRow.Index).Value & "?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
-                DataGridView6.Rows.RemoveAt(DataGridView6.CurrentRow.Index)
+        If e.Button = MouseButtons.Right AndAlso e.RowIndex >= 0 Then
+            If MsgBox("ATTENZIONE!!!" & vbCrLf & "Eliminare lo Sconto/Maggiorazione dei Dati Generali ID_Riga " & DataGridView6.Item(0, e.RowIndex).Value & "?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
+                DataGridView6.Rows.RemoveAt(e.RowIndex)
             End If
         End If
     End Sub
@@ -270,9 +270,9 @@ Partial Public Class zFatturePA
     End Sub
     Private Sub DataGridView5_CellMouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellMouseEventArgs) Handles DataGridView5.CellMouseDown
         '***** DATA_GRID_VIEW:DataGridView5
-        If e.Button = MouseButtons.Right Then
-            If MsgBox("ATTENZIONE!!!" & vbCrLf & "Eliminare la Cassa Previdenziale ID_Riga " & DataGridView5.Item(0, DataGridView5.CurrentRow.Index).Value & "?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
-                DataGridView5.Rows.RemoveAt(DataGridView5.CurrentRow.Index)
+        If e.Button = MouseButtons.Right AndAlso e.RowIndex >= 0 Then
+            If MsgBox("ATTENZIONE!!!" & vbCrLf & "Eliminare la Cassa Previdenziale ID_Riga " & DataGridView5.Item(0, e.RowIndex).Value & "?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
+                DataGridView5.Rows.RemoveAt(e.RowIndex)
             End If
         End If
     End Sub
