@@ -319,13 +319,17 @@ Partial Public Class zFatturePA
         End Try
     End Sub
     Private Sub AggiungiDDT()
+        Dim NumeroNuovo As Integer = 0
+        For riga = 0 To DataGridView13.RowCount - 1
+            If IsNumeric(DataGridView13.Item(2, riga).Value) AndAlso CInt(DataGridView13.Item(2, riga).Value) > NumeroNuovo Then NumeroNuovo = CInt(DataGridView13.Item(2, riga).Value)
+        Next
         Me.DataGridView13.Rows.Add(1)
         Me.DataGridView13.Item(0, DataGridView13.RowCount - 1).Value = DataGridView13.RowCount - 1
         Me.DataGridView13.Item(1, DataGridView13.RowCount - 1).Value = TextBox41.Text
-        ' The DDT number is RowCount read after the Add, one more than the ID in column 0. It
-        ' counts rows for every invoice, not only this one, and it is not renumbered after a
+        ' The DDT number is one more than the highest DDT number already in the grid. It
+        ' counts across every invoice, not only this one, and it is not renumbered after a
         ' removal.
-        Me.DataGridView13.Item(2, DataGridView13.RowCount - 1).Value = DataGridView13.RowCount
+        Me.DataGridView13.Item(2, DataGridView13.RowCount - 1).Value = NumeroNuovo + 1
         Me.DataGridView13.Item(3, DataGridView13.RowCount - 1).Value = TextBox129.Text
         Me.DataGridView13.Item(4, DataGridView13.RowCount - 1).Value = TextBox127.Text
         Me.DataGridView13.Item(5, DataGridView13.RowCount - 1).Value = ComboBox64.Text
