@@ -1,13 +1,23 @@
 Partial Public Class zFatturePA
     Inherits System.Windows.Forms.Form
 
+    Private Function ProssimoIdRiga(griglia As DataGridView) As Integer
+        Dim massimo As Integer = -1
+        For Each riga As DataGridViewRow In griglia.Rows
+            If Not riga.IsNewRow AndAlso riga.Cells(0).Value IsNot Nothing Then
+                massimo = Math.Max(massimo, CInt(Val(riga.Cells(0).Value.ToString())))
+            End If
+        Next
+        Return massimo + 1
+    End Function
+
     Private Sub AggiungiScontoMaggiornazioneDettaglioLinea()
 
         DataGridView16.Rows.Add(1)
-        ' Column 0 gets RowCount - 1, the row's position when added, and is later shown as
-        ' ID_Riga. Rows are not renumbered after a delete, so IDs can repeat: with rows 0, 1, 2,
-        ' deleting row 1 and adding again gives RowCount - 1 = 2 a second time.
-        DataGridView16.Item(0, DataGridView16.RowCount - 1).Value = DataGridView16.RowCount - 1
+        ' Column 0 gets one more than the highest ID already in the grid, and is later shown as
+        ' ID_Riga. Rows are not renumbered after a delete, but IDs do not repeat: with rows 0, 1, 2,
+        ' deleting row 1 and adding again gives 3.
+        DataGridView16.Item(0, DataGridView16.RowCount - 1).Value = ProssimoIdRiga(DataGridView16)
         ' Column 1 holds TextBox41, the line reference. The same value goes into column 1 of the
         ' contract and management-data grids.
         DataGridView16.Item(1, DataGridView16.RowCount - 1).Value = TextBox41.Text
@@ -342,9 +352,8 @@ Partial Public Class zFatturePA
 
 
         DataGridView18.Rows.Add(1)
-        ' This follows the same ID rule as the line-discount grid: the position at insert time,
-        ' never renumbered after a delete.
-        DataGridView18.Item(0, DataGridView18.RowCount - 1).Value = DataGridView18.RowCount - 1
+        ' This follows the same ID rule as the line-discount grid.
+        DataGridView18.Item(0, DataGridView18.RowCount - 1).Value = ProssimoIdRiga(DataGridView18)
         DataGridView18.Item(1, DataGridView18.RowCount - 1).Value = TextBox41.Text
         DataGridView18.Item(2, DataGridView18.RowCount - 1).Value = ComboBox28.Text
         DataGridView18.Item(3, DataGridView18.RowCount - 1).Value = ComboBox23.Text
