@@ -199,12 +199,12 @@ Partial Public Class zFatturePA
 
     Private Sub DataGridView12_CellMouseDown(sender As Object, e As DataGridViewCellMouseEventArgs) Handles DataGridView12.CellMouseDown
 
-        If e.Button = Windows.Forms.MouseButtons.Right Then
+        If e.Button = Windows.Forms.MouseButtons.Right AndAlso e.RowIndex >= 0 Then
 
-            ' Right-clicking does not move the current row, so this deletes the current row, which
-            ' may not be the row under the pointer.
-            If MsgBox("ATTENZIONE!!!" & vbCrLf & "Eliminare Dati SAL ID_Riga " & DataGridView12.Item(0, DataGridView12.CurrentRow.Index).Value & "?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
-                DataGridView12.Rows.RemoveAt(DataGridView12.CurrentRow.Index)
+            ' Right-clicking does not move the current row, so this deletes the row under the
+            ' pointer.
+            If MsgBox("ATTENZIONE!!!" & vbCrLf & "Eliminare Dati SAL ID_Riga " & DataGridView12.Item(0, e.RowIndex).Value & "?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
+                DataGridView12.Rows.RemoveAt(e.RowIndex)
             End If
 
         End If
@@ -279,10 +279,10 @@ Partial Public Class zFatturePA
 
     Private Sub DataGridView19_CellMouseDown(sender As Object, e As DataGridViewCellMouseEventArgs) Handles DataGridView19.CellMouseDown
 
-        If e.Button = Windows.Forms.MouseButtons.Right Then
+        If e.Button = Windows.Forms.MouseButtons.Right AndAlso e.RowIndex >= 0 Then
 
-            If MsgBox("ATTENZIONE!!!" & vbCrLf & "Eliminare Dati Veicoli ID_Riga " & DataGridView19.Item(0, DataGridView19.CurrentRow.Index).Value & "?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
-                DataGridView19.Rows.RemoveAt(DataGridView19.CurrentRow.Index)
+            If MsgBox("ATTENZIONE!!!" & vbCrLf & "Eliminare Dati Veicoli ID_Riga " & DataGridView19.Item(0, e.RowIndex).Value & "?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
+                DataGridView19.Rows.RemoveAt(e.RowIndex)
             End If
 
         End If
@@ -297,10 +297,10 @@ Partial Public Class zFatturePA
     Private Sub DataGridView13_CellMouseDown(sender As Object, e As DataGridViewCellMouseEventArgs) Handles DataGridView13.CellMouseDown
 
 
-        If e.Button = Windows.Forms.MouseButtons.Right Then
+        If e.Button = Windows.Forms.MouseButtons.Right AndAlso e.RowIndex >= 0 Then
 
-            If MsgBox("ATTENZIONE!!!" & vbCrLf & "Eliminare il DDT ID_Riga " & DataGridView13.Item(0, DataGridView13.CurrentRow.Index).Value & "?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
-                DataGridView13.Rows.RemoveAt(DataGridView13.CurrentRow.Index)
+            If MsgBox("ATTENZIONE!!!" & vbCrLf & "Eliminare il DDT ID_Riga " & DataGridView13.Item(0, e.RowIndex).Value & "?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
+                DataGridView13.Rows.RemoveAt(e.RowIndex)
                 ' Rebuilds the DDT number list so the deleted DDT can no longer be picked for
                 ' carrier data.
                 AssegnaNumeroDDT()
@@ -435,10 +435,10 @@ Partial Public Class zFatturePA
         DataGridView13.Rows.Add(1)
         DataGridView13.Item(0, DataGridView13.RowCount - 1).Value = DataGridView13.RowCount - 1
         DataGridView13.Item(1, DataGridView13.RowCount - 1).Value = TextBox41.Text
-        ' The DDT number is RowCount, one more than the ID in column 0: the first row gets ID 0
-        ' and number 1. It counts rows of every invoice, so numbers for one invoice need not start
+        ' The DDT number is one more than the highest number in column 2: the first row gets ID 0
+        ' and number 1. It looks at rows of every invoice, so numbers for one invoice need not start
         ' at 1.
-        DataGridView13.Item(2, DataGridView13.RowCount - 1).Value = DataGridView13.RowCount
+        DataGridView13.Item(2, DataGridView13.RowCount - 1).Value = ProssimoNumeroDDT()
         DataGridView13.Item(3, DataGridView13.RowCount - 1).Value = TextBox129.Text
         DataGridView13.Item(4, DataGridView13.RowCount - 1).Value = TextBox127.Text
         DataGridView13.Item(5, DataGridView13.RowCount - 1).Value = ComboBox64.Text
@@ -449,6 +449,16 @@ Partial Public Class zFatturePA
         MsgBox("Dati Inseriti.", MsgBoxStyle.Information)
 
     End Sub
+
+    Private Function ProssimoNumeroDDT() As Integer
+        Dim massimo As Integer = 0
+        For I = 0 To DataGridView13.RowCount - 1
+            If IsNumeric(DataGridView13.Item(2, I).Value) AndAlso CInt(DataGridView13.Item(2, I).Value) > massimo Then
+                massimo = CInt(DataGridView13.Item(2, I).Value)
+            End If
+        Next
+        Return massimo + 1
+    End Function
 
     Private Sub ResetDDT()
         TextBox129.Text = ""
