@@ -31,7 +31,7 @@ Partial Public Class zFatturePA
 
     Private Sub ResetDatiFatturaPrincipale()
         TextBox153.Text = ""
-        TextBox153.Text = "AAAA-MM-GG"
+        TextBox154.Text = "AAAA-MM-GG"
     End Sub
 
     Private Sub CheckBox27_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles CheckBox27.CheckedChanged
@@ -53,20 +53,18 @@ Partial Public Class zFatturePA
                 ResetDatiPagamento()
             Else
                 If MsgBox("I Dati della Fattura Principale della fattura " & TextBox41.Text & " risultano già inseriti." & vbCrLf & "Sovrascrivere i dati?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
-                    ' The loop runs backwards so that RemoveAt does not shift the rows still to be
-                    ' visited.
-                    For index = DataGridView21.RowCount - 1 To 0 Step -1
-                        If DataGridView21.Item(1, index).Value = TextBox41.Text Then
-                            DataGridView21.Rows.RemoveAt(index)
-                        End If
-                    Next
-                    ' The old rows for this invoice are already removed at this point, so a failed
-                    ' check leaves the invoice with no payment rows. The check runs only on this
-                    ' overwrite path, not on a first insert.
+                    ' The check runs only on this overwrite path, not on a first insert.
                     If Not VerificaDatiPagamento() Then
                         MsgBox("Attenzione! I dati non sono corretti, controllare e riprovare.", MsgBoxStyle.Exclamation)
                         Exit Sub
                     Else
+                        ' The loop runs backwards so that RemoveAt does not shift the rows still to be
+                        ' visited.
+                        For index = DataGridView21.RowCount - 1 To 0 Step -1
+                            If DataGridView21.Item(1, index).Value = TextBox41.Text Then
+                                DataGridView21.Rows.RemoveAt(index)
+                            End If
+                        Next
                         InserisciDatiPagamento()
                         ResetDatiPagamento()
                     End If
@@ -315,7 +313,7 @@ Partial Public Class zFatturePA
         objFileStream.Close()
     End Sub
     Public Sub EncodeFile(ByVal srcFile As String, ByVal destfile As String)
-        Dim objFileStream As New IO.FileStream(srcFile, IO.FileMode.Open)
+        Dim objFileStream As New IO.FileStream(srcFile, IO.FileMode.Open, IO.FileAccess.Read)
         ' The array length equals the file length: a 10-byte file gives bytes(9). CInt limits this
         ' to files under 2 GB.
         Dim bytes(CInt(objFileStream.Length) - 1) As Byte
