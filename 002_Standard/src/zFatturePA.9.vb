@@ -63,7 +63,7 @@ Partial Public Class zFatturePA
             Dim numerazione As String
             numerazione = ""
             ' A blank series adds no suffix, and series "A" gives "/A".
-            If DataGridView1.Item(6, m).Value.ToString.Trim(" "c) <> "" Then numerazione = "/" & DataGridView1.Item(6, m).Value
+            If ("" & DataGridView1.Item(6, m).Value).Trim(" "c) <> "" Then numerazione = "/" & DataGridView1.Item(6, m).Value
             Dim StrragsocialeMittente As String
             StrragsocialeMittente = TextBox13.Text
             Dim SVia, Scitta, SNCivico, SCAP, SStato, Spartitaiva, Srag, Sanno, NMercato, LogoNomeFile As String
@@ -86,11 +86,15 @@ Partial Public Class zFatturePA
             cmdx.Parameters.AddWithValue("@Anno", AA)
             cmdx.Parameters.AddWithValue("@Numerazione", "" & DataGridView1.Item(6, m).Value)
             Dim drrx As MySqlDataReader = cmdx.ExecuteReader()
-            drrx.Read()
-            Dim ultimafat As Integer = drrx.Item(0)
-            ' Close the reader before the next command, because a MySQL connection allows only one
-            ' open reader at a time.
-            drrx.Close()
+            Dim ultimafat As Integer
+            Try
+                drrx.Read()
+                ultimafat = drrx.Item(0)
+            Finally
+                ' Close the reader before the next command, because a MySQL connection allows only one
+                ' open reader at a time.
+                drrx.Close()
+            End Try
             strsql = "INSERT INTO IntestazioneFattura (Fattura,Nome,Via,N,CAP,Citta,Stato,Piva,CF,Reg,Logo) VALUES (@Fattura,@Nome,@Via,@N,@CAP,@Citta,@Stato,@Piva,@CF,@Reg,@Logo)"
             Dim cmdADD2 As New MySqlCommand(strsql, objConnection)
             cmdADD2.Parameters.AddWithValue("@Fattura", ultimafat)
@@ -234,8 +238,8 @@ Partial Public Class zFatturePA
             ' scrive1 becomes 1 only if some DataGridView6 row belongs to this invoice, and the
             ' overall adjustment line is written only then.
             Dim scrive1 As Integer = 0
+            Dim prez3b As Double = 0
             For m0 = 0 To DataGridView6.RowCount - 1
-                Dim prez3b As Double = 0
                 If DataGridView6.Item(1, m0).Value = NN Then
                     Select Case DataGridView6.Item(2, m0).Value
                         Case "SC"
@@ -245,8 +249,8 @@ Partial Public Class zFatturePA
                     End Select
                     scrive1 = 1
                 End If
-                imponibile = Math.Round(prez3b, 2, MidpointRounding.AwayFromZero).ToString.Replace(".", ",")
             Next
+            imponibile = Math.Round(prez3b, 2, MidpointRounding.AwayFromZero).ToString.Replace(".", ",")
             ' The overall adjustment is written as one unit of "n" with zero rate and no code,
             ' with its amount in both PrezzoUni and Prez3.
             If scrive1 = 1 Then
