@@ -57,7 +57,7 @@ Public Class zGestArtIva
         ' Exactly n rows were pre-added above, so the loop reads one record per row. Only the code
         ' column is shown; the content is fetched again on click.
         For i = 0 To (n - 1) Step 1
-            objReader.Read()
+            If Not objReader.Read() Then Exit For
             DataGridView1.Rows(i).Cells(0).Value = objReader.Item(0).ToString
         Next
         objReader.Close()
@@ -116,11 +116,12 @@ Err_:
             objCommand.Parameters.AddWithValue("@artiva", TextBox1.Text)
             Dim objReader As MySqlDataReader
             objReader = objCommand.ExecuteReader
-            objReader.Read()
-            ' TextBox4 keeps the stored text for display and for the delete prompt. TextBox3 is
-            ' the editable copy saved by modifica and salva.
-            TextBox4.Text = objReader.Item(0).ToString
-            TextBox3.Text = objReader.Item(0).ToString
+            If objReader.Read() Then
+                ' TextBox4 keeps the stored text for display and for the delete prompt. TextBox3 is
+                ' the editable copy saved by modifica and salva.
+                TextBox4.Text = objReader.Item(0).ToString
+                TextBox3.Text = objReader.Item(0).ToString
+            End If
             objReader.Close()
 
             If objConnection.State = ConnectionState.Open Then
