@@ -46,9 +46,9 @@ Public Class zGestArtIva
         Else
             Button3.Enabled = (TextBox2.Text <> "")
         End If
-        ' Exactly count records are read, so rows added between the two queries are not listed.
+        ' At most count records are read, so rows added between the two queries are not listed.
         For contatore As Integer = 0 To count - 1
-            SDR.Read()
+            If Not SDR.Read() Then Exit For
             DataGridView1.Rows(contatore).Cells(0).Value = SDR.Item(0).ToString
         Next
 
@@ -88,8 +88,8 @@ errh:
     End Sub
 
     Private Sub DataGridView1_CellClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView1.CellClick
-        ' Clicking the last grid row loads nothing and only disables Elimina.
-        If DataGridView1.CurrentRow.Index <> DataGridView1.RowCount - 1 Then
+        ' Clicking the new-record row loads nothing and only disables Elimina.
+        If Not DataGridView1.CurrentRow.IsNewRow Then
             Button3.Enabled = False
             ' TextBox1 keeps the stored key for the WHERE clauses, TextBox2 takes the new name;
             ' TextBox4 and TextBox3 do the same for the content.
@@ -106,9 +106,13 @@ errh:
             Dim objCommand As New MySqlCommand(sSQL, objConnection)
             objCommand.Parameters.AddWithValue("@ARTIVA", ARTIVA)
             Dim SDR As MySqlDataReader = objCommand.ExecuteReader
-            SDR.Read()
-            TextBox4.Text = SDR.Item(0).ToString
-            TextBox3.Text = SDR.Item(0).ToString
+            If SDR.Read() Then
+                TextBox4.Text = SDR.Item(0).ToString
+                TextBox3.Text = SDR.Item(0).ToString
+            Else
+                TextBox4.Text = ""
+                TextBox3.Text = ""
+            End If
             SDR.Close()
             If objConnection.State = ConnectionState.Open Then
                 objConnection.Close()
@@ -240,6 +244,7 @@ errh:
     End Sub
 
     Private Sub cancella()
+        Button1.Enabled = False
         TextBox1.Text = ""
         TextBox2.Text = ""
         TextBox3.Text = ""
