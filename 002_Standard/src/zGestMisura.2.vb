@@ -47,10 +47,10 @@ Public Class zGestMisura
             DataGridView1.Rows.Add(r)
         End If
 
-        ' Exactly r names are read, so the loop relies on the count and the SELECT returning the
-        ' same number of rows.
+        ' At most r names are read. If the SELECT returns fewer rows than the count, the loop
+        ' stops early and the remaining rows stay blank.
         For i As Integer = 0 To r - 1
-            dr.Read()
+            If Not dr.Read() Then Exit For
             DataGridView1.Rows(i).Cells(0).Value = dr.Item(0).ToString
         Next
         dr.Close()
@@ -151,6 +151,14 @@ ErrorHandler:
         On Error GoTo ErrorHandler
         If objConnection.State = ConnectionState.Closed Then
             objConnection.Open()
+        End If
+        ' The new name is counted first, and the UPDATE runs only when no other row has it yet.
+        Dim objCommandC As New MySqlCommand("SELECT count(*) FROM Misura WHERE Nome=@NomeNuovo", objConnection)
+        objCommandC.Parameters.AddWithValue("@NomeNuovo", TextBox2.Text)
+        If CInt(objCommandC.ExecuteScalar()) > 0 And StrComp(TextBox1.Text, TextBox2.Text, CompareMethod.Text) <> 0 Then
+            MsgBox("L'unità di misura è già presente.", MsgBoxStyle.Exclamation)
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
+            Exit Sub
         End If
         ' Every row named like the selected unit gets the new name.
         Dim SQL = "UPDATE Misura SET Nome=@NomeNuovo WHERE Nome=@Nome"
