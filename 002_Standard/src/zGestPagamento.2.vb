@@ -61,10 +61,10 @@ Public Class zGestPagamento
             DataGridView1.Rows.Add(myNumRecord)
         End If
 
-        ' Reads exactly myNumRecord names from the second query, one per grid row added above. The
+        ' Reads up to myNumRecord names from the second query, one per grid row added above. The
         ' count and the names come from two separate statements.
         For i As Integer = 0 To myNumRecord - 1 Step 1
-            ds.Read()
+            If Not ds.Read() Then Exit For
             DataGridView1.Rows(i).Cells(0).Value = ds(0).ToString
         Next i
 
@@ -81,6 +81,8 @@ Public Class zGestPagamento
         Exit Sub
 
 gestErr:
+        If ds IsNot Nothing AndAlso Not ds.IsClosed Then ds.Close()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
 
         If Err.Number <> 0 Then
             If objConnection.State = ConnectionState.Open Then objConnection.Close()
