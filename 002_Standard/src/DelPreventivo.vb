@@ -471,6 +471,7 @@ CheckError:
 
 
         PrintPreviewDialog1.ShowDialog()
+        PrintPreviewDialog1.Dispose()
 
 
     End Sub
