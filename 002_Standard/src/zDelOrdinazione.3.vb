@@ -628,6 +628,13 @@ L0:
 
         End If
 
+        font6.Dispose()
+        font10.Dispose()
+        font11f.Dispose()
+        font12.Dispose()
+        font18.Dispose()
+        font8f.Dispose()
+
     End Sub
 
 
