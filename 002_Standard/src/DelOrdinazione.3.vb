@@ -685,6 +685,13 @@ errorHandler:
             IO.File.AppendAllText(Application.StartupPath & "\Error.log", Now.Day.ToString & "/" & Now.Month.ToString & "/" & Now.Year.ToString & " Ora:" & Now.Hour & ":" & Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbNewLine)
         End If
 
+        MyFont.Dispose()
+        MyFont10.Dispose()
+        MyFont11.Dispose()
+        MyFont10b.Dispose()
+        MyFont16.Dispose()
+        MyFont7grassetto.Dispose()
+
     End Sub
 
 
