@@ -92,6 +92,7 @@ Partial Public Class DelOrdinazione
 ' Normal completion also falls through to L0. The Err.Number test keeps that path silent.
 L0:
         If Err.Number <> 0 Then
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" + Str(Err.Number) + " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim Path As String = Application.StartupPath & "\Error.log"
             Dim errstring(17) As String
@@ -165,6 +166,7 @@ L0:
 
 L0:
         If Err.Number <> 0 Then
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" + Str(Err.Number) + " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim Path As String = Application.StartupPath & "\Error.log"
             Dim errstring(17) As String
