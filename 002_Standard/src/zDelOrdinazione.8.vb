@@ -50,6 +50,7 @@ Partial Public Class zDelOrdinazione
         Exit Sub
 
 espandi:
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
         If Not Err().Number = 0 Then
             MsgBox("Unexpected error" & Str(Err().Number) & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             File.AppendAllText(Application.StartupPath & "\Error.log", Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - " & "Error Number: " & Err().Number & " Line:" & Err().Erl & " in Form " & Me.Name.ToString & " - " & "Descrizione Tecnica: " & Err().Description & vbCrLf)
