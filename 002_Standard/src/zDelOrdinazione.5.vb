@@ -75,12 +75,17 @@ PROC_ERR:
         End If
     End Sub
     ''' <summary>
-    ''' The first row whose column 6 equals "0" sets ARTIVA to 1, shows the extra fields and stops.
-    ''' Otherwise the last row checked leaves ARTIVA at 0 with those fields hidden. With an empty
-    ''' grid the loop never runs, so ARTIVA and the controls keep their previous state.
+    ''' ARTIVA starts at 0 with the extra controls hidden; the first line whose cell 6 equals "0"
+    ''' sets it to 1, shows them and stops the loop.
     ''' </summary>
     Private Sub controlloartiva()
         Dim i As Int32
+        ARTIVA = 0
+        ComboBox6.Enabled = True
+        ComboBox6.Visible = False
+        TextBox13.Visible = False
+        Label17.Visible = False
+        Label18.Visible = False
         For i = 0 To DataGridView1.RowCount - 1 Step 1
             If DataGridView1.Rows(i).Cells(6).Value = "0" Then
                 ARTIVA = 1
@@ -90,13 +95,6 @@ PROC_ERR:
                 Label17.Visible = True
                 Label18.Visible = True
                 Exit Sub
-            Else
-                ARTIVA = 0
-                ComboBox6.Enabled = True
-                ComboBox6.Visible = False
-                TextBox13.Visible = False
-                Label17.Visible = False
-                Label18.Visible = False
             End If
         Next
     End Sub
