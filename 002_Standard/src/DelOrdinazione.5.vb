@@ -75,13 +75,17 @@ L0:
         End If
     End Sub
     ''' <summary>
-    ''' ARTIVA becomes 1 and the extra controls are shown as soon as any line has cell 6 equal to
-    ''' "0"; the loop stops there. If no line matches, the last pass leaves ARTIVA at 0 with the
-    ''' controls hidden. With no lines at all the loop does not run, so ARTIVA and the controls keep
-    ''' their previous state.
+    ''' ARTIVA starts at 0 with the extra controls hidden; the first line whose cell 6 equals "0"
+    ''' sets it to 1, shows them and stops the loop.
     ''' </summary>
     Private Sub controlloartiva()
         Dim i As Integer = 0
+        ARTIVA = 0
+        ComboBox6.Enabled = True
+        ComboBox6.Visible = False
+        TextBox13.Visible = False
+        Label17.Visible = False
+        Label18.Visible = False
         For i = 0 To DataGridView1.RowCount - 1
             If DataGridView1.Rows(i).Cells(6).Value = "0" Then
                 ARTIVA = 1
@@ -91,13 +95,6 @@ L0:
                 Label17.Visible = True
                 Label18.Visible = True
                 Exit Sub
-            Else
-                ARTIVA = 0
-                ComboBox6.Enabled = True
-                ComboBox6.Visible = False
-                TextBox13.Visible = False
-                Label17.Visible = False
-                Label18.Visible = False
             End If
         Next
     End Sub
