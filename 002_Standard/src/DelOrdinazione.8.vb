@@ -338,11 +338,16 @@ errhand:
         End If
     End Sub
     ''' <summary>
-    ''' Any row with rate "0" sets ARTIVA to 1, shows TextBox13, the labels and a disabled
-    ''' ComboBox6, and stops the scan. Otherwise the settings for no exempt lines apply. With no
-    ''' rows the loop does not run and the previous state stays.
+    ''' ARTIVA starts at 0 with the extra controls hidden; the first line whose cell 6 equals "0"
+    ''' sets it to 1, shows them and stops the loop.
     ''' </summary>
     Private Sub controlloartiva()
+        ARTIVA = 0
+        ComboBox6.Enabled = True
+        ComboBox6.Visible = False
+        TextBox13.Visible = False
+        Label17.Visible = False
+        Label18.Visible = False
         For x = 0 To DataGridView1.RowCount - 1
             If DataGridView1.Rows(x).Cells(6).Value = "0" Then
                 ARTIVA = 1
@@ -352,13 +357,6 @@ errhand:
                 Label17.Visible = True
                 Label18.Visible = True
                 Exit For
-            Else
-                ARTIVA = 0
-                ComboBox6.Enabled = True
-                ComboBox6.Visible = False
-                TextBox13.Visible = False
-                Label17.Visible = False
-                Label18.Visible = False
             End If
         Next x
 
