@@ -284,7 +284,7 @@ myerror:
         myreader2.Read()
         Dim NumRecord As Integer = myreader2(0)
         ' Rows are addressed from index 0, so the grid is expected to be empty here.
-        DataGridView1.Rows.Add(NumRecord)
+        If NumRecord > 0 Then DataGridView1.Rows.Add(NumRecord)
         myreader2.Close()
 
         ' SELECT * is read by position, so the indexes below depend on the column order of
