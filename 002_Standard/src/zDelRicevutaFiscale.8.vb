@@ -576,6 +576,7 @@ L0:
             File.AppendAllText(sStackTrace, DateTime.Now.Day.ToString + "/" + DateTime.Now.Month.ToString + "/" + DateTime.Now.Year.ToString + " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " + Me.Name.ToString + " - Descrizione Tecnica: " + Err.Description + vbCrLf)
             If BEPRO_logo IsNot Nothing Then BEPRO_logo.Close()
             If objConnection.State = ConnectionState.Open Then objConnection.Close()
+            STARTC = 0 : ENDC = 0 : NumPagParziale = 1 : RIGHEfatte = 0
         Else
         End If
         c1font.Dispose() : c2font.Dispose() : c3font.Dispose() : c4font.Dispose() : c5font.Dispose() : c6font.Dispose()
