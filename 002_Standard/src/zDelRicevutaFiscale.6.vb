@@ -51,6 +51,7 @@ errorHandler:
         If Err.Number <> 0 Then
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             File.AppendAllText(Application.StartupPath & "\Error.log", Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & (Date.Now.Hour).ToString & ":" & (Date.Now.Minute).ToString & " - " & "Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - " & "Descrizione Tecnica: " & Err.Description + vbCrLf)
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
 
         End If
         Exit Sub
@@ -104,6 +105,7 @@ errorHandler:
         If Err.Number <> 0 Then
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             File.AppendAllText(Application.StartupPath & "\Error.log", Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & (Date.Now.Hour).ToString & ":" & (Date.Now.Minute).ToString & " - " & "Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - " & "Descrizione Tecnica: " & Err.Description + vbCrLf)
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
         End If
         Exit Sub
     End Sub
@@ -333,6 +335,7 @@ errorHandler:
         If Err.Number <> 0 Then
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             File.AppendAllText(Application.StartupPath & "\Error.log", Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & (Date.Now.Hour).ToString & ":" & (Date.Now.Minute).ToString & " - " & "Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - " & "Descrizione Tecnica: " & Err.Description + vbCrLf)
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
 
         End If
         Exit Sub
