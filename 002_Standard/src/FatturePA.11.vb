@@ -46,7 +46,7 @@ Partial Public Class FatturePA
             Dim objDR1 As OleDbDataAdapter
             objDR1 = objCmd001.ExecuteScalar()
             Dim valutatata61251 As String = ""
-            If DataGridView1(6, i).Value.ToString.Trim(" ") <> "" Then
+            If CStr(DataGridView1(6, i).Value & "").Trim(" ") <> "" Then
                 valutatata61251 = "/" & CStr(DataGridView1(6, i).Value & "").Replace("'", "''")
             End If
 
