@@ -237,6 +237,9 @@ Partial Public Class zFatturePA
         If Numero.Contains(".") = False Then
             Numero = Numero & ".00"
             Return Numero
+        ElseIf Numero.EndsWith(".") Then
+            Numero = Numero & "00"
+            Return Numero
         ElseIf Numero.Chars(Numero.Length() - 2) = "." Then
             Numero = Numero & "0"
             Return Numero
@@ -482,7 +485,7 @@ Partial Public Class zFatturePA
                         For SelezionePrima = 0 To DataGridView4.RowCount - 1
                             If SelezionePrima <> DataGridView4.CurrentRow.Index Then ComboBox24.Items.Add(DataGridView4(1, SelezionePrima).Value)
                         Next
-                        ComboBox24.SelectedItem = SelezionaPrima
+                        ComboBox24.SelectedIndex = ComboBox24.FindStringExact(SelezionaPrima)
 
 
                     Else
@@ -555,7 +558,7 @@ Partial Public Class zFatturePA
                 Else
                     ' Putting the old item back raises this event again. The item then equals
                     ' TextBox41, so no second prompt appears.
-                    ComboBox24.SelectedItem = TextBox41.Text
+                    ComboBox24.SelectedIndex = ComboBox24.FindStringExact(TextBox41.Text)
 
                 End If
 
