@@ -220,6 +220,8 @@ Partial Public Class FatturePA
         Numero = Numero.Replace(",", ".")
         If Not Numero.Contains(".") Then
             Return Numero + ".00"
+        ElseIf Numero.EndsWith(".") Then
+            Return Numero + "00"
         Else
             If Numero(Numero.Length - 2) = "." Then
                 Return Numero + "0"
@@ -473,7 +475,7 @@ Partial Public Class FatturePA
                 For ii As Integer = 0 To DataGridView4.RowCount - 1
                     If ii <> DataGridView4.CurrentRow.Index Then ComboBox24.Items.Add(DataGridView4.Item(1, ii).Value)
                 Next
-                ComboBox24.SelectedItem = Scelta
+                ComboBox24.SelectedIndex = ComboBox24.FindStringExact(Scelta)
             Else
                 Dim Scelta As String
                 Scelta = ComboBox24.Text
@@ -528,7 +530,7 @@ Partial Public Class FatturePA
                 If MsgBox("Attenzione!!!" & vbCrLf & "Cambiando la fattura selezionata si perderanno" & vbCrLf & "i dati non inseriti della precedente fattura selezionata." & vbCrLf & "Continuare?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                     TextBox41.Text = ComboBox24.Text
                 Else
-                    ComboBox24.SelectedItem = TextBox41.Text
+                    ComboBox24.SelectedIndex = ComboBox24.FindStringExact(TextBox41.Text)
                 End If
             End If
         Else
