@@ -28,8 +28,8 @@ Partial Public Class zFatturePA
         ' implicitly. An empty or non-numeric cell throws here. CurrentRow must not be Nothing.
         Dim NumeroDoc As Integer = DataGridView20.Item(0, DataGridView20.CurrentRow.Index).Value
 
-        ' Only a Closed connection is opened. The method never closes it, so it stays open after
-        ' the method returns.
+        ' Only a Closed connection is opened. The method closes it only when loading fails, so
+        ' otherwise it stays open after the method returns.
         If objConnection.State = ConnectionState.Closed Then
             objConnection.Open()
         End If
@@ -58,26 +58,29 @@ Partial Public Class zFatturePA
             sSQL = "SELECT * FROM FattureElettroniche WHERE DOC=" & NumeroDoc & ""
             objCmd = New MySqlCommand(sSQL, objConnection)
             MyDataSet = objCmd.ExecuteReader
+            Dim TabFatture As New DataTable
+            TabFatture.Load(MyDataSet)
+            MyDataSet.Close()
             Try
 
             ' This loop runs exactly Conteggio times and never checks what Read returns. The count
-            ' query and this select must keep the same WHERE clause. If they disagree, Item is
-            ' called on a reader with no current row and throws. Every count-then-read section
+            ' query and this select must keep the same WHERE clause. If they disagree, a row
+            ' that is not there is read and the call throws. Every count-then-read section
             ' below follows the same rule.
             For ContFatt = 0 To Conteggio - 1
 
-                MyDataSet.Read()
+                Dim RigaFattura As DataRow = TabFatture.Rows(ContFatt)
                 ' TextBox2 and TextBox172 are set only when the document has exactly one invoice
                 ' row. With two or more rows they keep whatever they held before this call.
                 If Conteggio = 1 Then
-                    TextBox2.Text = MyDataSet.Item(12).ToString
-                    TextBox172.Text = MyDataSet.Item(13).ToString
+                    TextBox2.Text = RigaFattura.Item(12).ToString
+                    TextBox172.Text = RigaFattura.Item(13).ToString
                 End If
 
                 ' This is the ID of the current invoice row. Every later query filters on
                 ' IDFattura equal to this value, so each pass loads only the detail rows that
                 ' belong to this invoice row.
-                IDrigaIntestazioneFatture = CType(MyDataSet.Item(0), Integer)
+                IDrigaIntestazioneFatture = CType(RigaFattura.Item(0), Integer)
 
                 ' RigaOdierna decides where the header comes from. The supplier, representative,
                 ' customer and issuer controls are filled only while it is 0, which means from the
@@ -1218,10 +1221,12 @@ Partial Public Class zFatturePA
 
             Next ContFatt
 
-            ' The invoice reader supplies the next row on every pass, so it can be closed only
-            ' after the last invoice row has been processed, or when the load fails.
-            Finally
-            MyDataSet.Close()
+            ' The invoice rows were copied into TabFatture before the loop, so the reader is
+            ' already closed here. A failed load closes the connection, and with it any reader
+            ' left open.
+            Catch
+            objConnection.Close()
+            Throw
             End Try
 
         End If
