@@ -766,6 +766,7 @@ Partial Public Class zFatturePA
             If DataGridView2.RowCount > 0 Then
                 ' The connection is opened only if closed here and closed only if open at the end.
                 ' Each document pass therefore leaves it in the closed state it found it in.
+                Try
                 If objConnectionFTPA.State = ConnectionState.Closed Then
                     objConnectionFTPA.Open()
                 End If
@@ -794,14 +795,14 @@ Partial Public Class zFatturePA
                         ' The taxable amount starts from column 20. Every matching line discount
                         ' or surcharge then moves it down (SC) or up (anything else). Scinto
                         ' records whether any matched, and with it which insert form is used.
-                        TotaleImponibile = DataGridView2.Item(20, i).Value
+                        TotaleImponibile = DataGridView2.Item(20, i).Value.ToString.Replace(".", ",")
                         TotaleImpSconto = 0
                         'CICLO PER LO SCONTO DELLA LINEA DI PRT
                         For ii = 0 To DataGridView16.RowCount - 1
                             ' A line discount belongs to this line when both the document key
                             ' (column 1) and the line number (column 3) match.
                             If DataGridView2.Item(1, i).Value = DataGridView16.Item(1, ii).Value And DataGridView2.Item(3, i).Value = DataGridView16.Item(2, ii).Value Then
-                                TamponeTempSconto = DataGridView16.Item(5, ii).Value
+                                TamponeTempSconto = DataGridView16.Item(5, ii).Value.ToString.Replace(".", ",")
                                 If DataGridView16.Item(3, ii).Value = "SC" Then
                                     Scinto = 1
                                     TotaleImponibile = TotaleImponibile - TamponeTempSconto
@@ -829,7 +830,7 @@ Partial Public Class zFatturePA
                             ' Imposta is recalculated from the adjusted taxable amount and the
                             ' rate in column 12. Example: taxable 90 at rate 22 gives (90 / 100) *
                             ' 22 = 19.8.
-                            TotaleImpSconto = (TotaleImponibile / 100) * (DataGridView2.Item(12, i).Value)
+                            TotaleImpSconto = (TotaleImponibile / 100) * (DataGridView2.Item(12, i).Value.ToString.Replace(".", ","))
                             TamponeImposta = NumeroConDecimali(TotaleImpSconto.ToString.Replace(",", "."))
                             ' Text columns are wrapped in quotes with embedded single quotes
                             ' doubled. Numeric columns go in as the grid text, so they must
@@ -1035,9 +1036,11 @@ Partial Public Class zFatturePA
                 End If
 
 
+                Finally
                 If objConnectionFTPA.State = ConnectionState.Open Then
                     objConnectionFTPA.Close()
                 End If
+                End Try
 
             End If
 
