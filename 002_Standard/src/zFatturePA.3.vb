@@ -71,14 +71,14 @@ Partial Public Class zFatturePA
         If TextBox12.Text <> "" Then TestoDaVisualizzare &= Prx3 & CostantePrx & "<CodiceFiscale>" & TextBox12.Text & "</CodiceFiscale>" & vbCrLf
         TestoDaVisualizzare &= Prx3 & CostantePrx & "<Anagrafica>" & vbCrLf
         ' Denominazione and Nome/Cognome are exclusive and the radio button picks one. Titolo and
-        ' CodiceEORI go only with a personal name.
+        ' CodEORI go only with a personal name.
         If RadioButton1.Checked = True Then
-            TestoDaVisualizzare &= Prx3 & CostantePrx & CostantePrx & "<Denominazione>" & TextBox13.Text & "</Denominazione>" & vbCrLf
+            TestoDaVisualizzare &= Prx3 & CostantePrx & CostantePrx & "<Denominazione>" & System.Security.SecurityElement.Escape(TextBox13.Text) & "</Denominazione>" & vbCrLf
         Else
             TestoDaVisualizzare &= Prx3 & CostantePrx & CostantePrx & "<Nome>" & TextBox14.Text & "</Nome>" & vbCrLf
             TestoDaVisualizzare &= Prx3 & CostantePrx & CostantePrx & "<Cognome>" & TextBox15.Text & "</Cognome>" & vbCrLf
             If TextBox16.Text <> "" Then TestoDaVisualizzare &= Prx3 & CostantePrx & CostantePrx & "<Titolo>" & TextBox16.Text & "</Titolo>" & vbCrLf
-            If TextBox17.Text <> "" Then TestoDaVisualizzare &= Prx3 & CostantePrx & CostantePrx & "<CodiceEORI>" & TextBox17.Text & "</CodiceEORI>" & vbCrLf
+            If TextBox17.Text <> "" Then TestoDaVisualizzare &= Prx3 & CostantePrx & CostantePrx & "<CodEORI>" & TextBox17.Text & "</CodEORI>" & vbCrLf
         End If
         TestoDaVisualizzare &= Prx3 & CostantePrx & "</Anagrafica>" & vbCrLf
 
@@ -86,7 +86,7 @@ Partial Public Class zFatturePA
         If TextBox19.Text <> "" Then TestoDaVisualizzare &= Prx3 & CostantePrx & "<ProvinciaAlbo>" & TextBox19.Text & "</ProvinciaAlbo>" & vbCrLf
         If TextBox20.Text <> "" Then TestoDaVisualizzare &= Prx3 & CostantePrx & "<NumeroIscrizioneAlbo>" & TextBox20.Text & "</NumeroIscrizioneAlbo>" & vbCrLf
         ' Skipped both when empty and when still showing the date mask.
-        If TextBox21.Text <> "" And TextBox21.Text <> "AAAA-MM-GG" Then TestoDaVisualizzare &= Prx3 & CostantePrx & "<DataIscrizionealbo>" & TextBox21.Text & "</DataIscrizionealbo>" & vbCrLf
+        If TextBox21.Text <> "" And TextBox21.Text <> "AAAA-MM-GG" Then TestoDaVisualizzare &= Prx3 & CostantePrx & "<DataIscrizioneAlbo>" & TextBox21.Text & "</DataIscrizioneAlbo>" & vbCrLf
 
         TestoDaVisualizzare &= Prx3 & CostantePrx & "<RegimeFiscale>" & TextBox22.Text & "</RegimeFiscale>" & vbCrLf
 
@@ -160,12 +160,12 @@ Partial Public Class zFatturePA
             If TextBox44.Text <> "" Then TestoDaVisualizzare &= Prx3 & CostantePrx & "<CodiceFiscale>" & TextBox44.Text & "</CodiceFiscale>" & vbCrLf
             TestoDaVisualizzare &= Prx3 & CostantePrx & "<Anagrafica>" & vbCrLf
             If RadioButton3.Checked = True Then
-                TestoDaVisualizzare &= Prx3 & CostantePrx & CostantePrx & "<Denominazione>" & TextBox45.Text & "</Denominazione>" & vbCrLf
+                TestoDaVisualizzare &= Prx3 & CostantePrx & CostantePrx & "<Denominazione>" & System.Security.SecurityElement.Escape(TextBox45.Text) & "</Denominazione>" & vbCrLf
             Else
                 TestoDaVisualizzare &= Prx3 & CostantePrx & CostantePrx & "<Nome>" & TextBox46.Text & "</Nome>" & vbCrLf
                 TestoDaVisualizzare &= Prx3 & CostantePrx & CostantePrx & "<Cognome>" & TextBox47.Text & "</Cognome>" & vbCrLf
                 If TextBox48.Text <> "" Then TestoDaVisualizzare &= Prx3 & CostantePrx & CostantePrx & "<Titolo>" & TextBox48.Text & "</Titolo>" & vbCrLf
-                If TextBox49.Text <> "" Then TestoDaVisualizzare &= Prx3 & CostantePrx & CostantePrx & "<CodiceEORI>" & TextBox49.Text & "</CodiceEORI>" & vbCrLf
+                If TextBox49.Text <> "" Then TestoDaVisualizzare &= Prx3 & CostantePrx & CostantePrx & "<CodEORI>" & TextBox49.Text & "</CodEORI>" & vbCrLf
             End If
             TestoDaVisualizzare &= Prx3 & CostantePrx & "</Anagrafica>" & vbCrLf
             TestoDaVisualizzare &= Prx3 & "</DatiAnagrafici>" & vbCrLf
@@ -186,12 +186,12 @@ Partial Public Class zFatturePA
         End If
         TestoDaVisualizzare &= Prx3 & CostantePrx & "<Anagrafica>" & vbCrLf
         If RadioButton5.Checked = True Then
-            TestoDaVisualizzare &= Prx3 & CostantePrx & CostantePrx & "<Denominazione>" & TextBox54.Text & "</Denominazione>" & vbCrLf
+            TestoDaVisualizzare &= Prx3 & CostantePrx & CostantePrx & "<Denominazione>" & System.Security.SecurityElement.Escape(TextBox54.Text) & "</Denominazione>" & vbCrLf
         Else
             TestoDaVisualizzare &= Prx3 & CostantePrx & CostantePrx & "<Nome>" & TextBox53.Text & "</Nome>" & vbCrLf
             TestoDaVisualizzare &= Prx3 & CostantePrx & CostantePrx & "<Cognome>" & TextBox52.Text & "</Cognome>" & vbCrLf
             If TextBox51.Text <> "" Then TestoDaVisualizzare &= Prx3 & CostantePrx & CostantePrx & "<Titolo>" & TextBox51.Text & "</Titolo>" & vbCrLf
-            If TextBox50.Text <> "" Then TestoDaVisualizzare &= Prx3 & CostantePrx & CostantePrx & "<CodiceEORI>" & TextBox50.Text & "</CodiceEORI>" & vbCrLf
+            If TextBox50.Text <> "" Then TestoDaVisualizzare &= Prx3 & CostantePrx & CostantePrx & "<CodEORI>" & TextBox50.Text & "</CodEORI>" & vbCrLf
         End If
         TestoDaVisualizzare &= Prx3 & CostantePrx & "</Anagrafica>" & vbCrLf
         TestoDaVisualizzare &= Prx3 & "</DatiAnagrafici>" & vbCrLf
@@ -219,12 +219,12 @@ Partial Public Class zFatturePA
             If TextBox69.Text <> "" Then TestoDaVisualizzare &= Prx3 & CostantePrx & "<CodiceFiscale>" & TextBox69.Text & "</CodiceFiscale>" & vbCrLf
             TestoDaVisualizzare &= Prx3 & CostantePrx & "<Anagrafica>" & vbCrLf
             If RadioButton7.Checked = True Then
-                TestoDaVisualizzare &= Prx3 & CostantePrx & CostantePrx & "<Denominazione>" & TextBox68.Text & "</Denominazione>" & vbCrLf
+                TestoDaVisualizzare &= Prx3 & CostantePrx & CostantePrx & "<Denominazione>" & System.Security.SecurityElement.Escape(TextBox68.Text) & "</Denominazione>" & vbCrLf
             Else
                 TestoDaVisualizzare &= Prx3 & CostantePrx & CostantePrx & "<Nome>" & TextBox67.Text & "</Nome>" & vbCrLf
                 TestoDaVisualizzare &= Prx3 & CostantePrx & CostantePrx & "<Cognome>" & TextBox66.Text & "</Cognome>" & vbCrLf
                 If TextBox65.Text <> "" Then TestoDaVisualizzare &= Prx3 & CostantePrx & CostantePrx & "<Titolo>" & TextBox65.Text & "</Titolo>" & vbCrLf
-                If TextBox64.Text <> "" Then TestoDaVisualizzare &= Prx3 & CostantePrx & CostantePrx & "<CodiceEORI>" & TextBox64.Text & "</CodiceEORI>" & vbCrLf
+                If TextBox64.Text <> "" Then TestoDaVisualizzare &= Prx3 & CostantePrx & CostantePrx & "<CodEORI>" & TextBox64.Text & "</CodEORI>" & vbCrLf
             End If
             TestoDaVisualizzare &= Prx3 & CostantePrx & "</Anagrafica>" & vbCrLf
             TestoDaVisualizzare &= Prx3 & "</DatiAnagrafici>" & vbCrLf
@@ -372,7 +372,7 @@ Partial Public Class zFatturePA
                             TestoDaVisualizzare &= Prx3 & Prx2 & "<NumItem>" & NumItem & "</NumItem>" & vbCrLf
                         End If
                         If CodiceCup <> "" Then
-                            TestoDaVisualizzare &= Prx3 & Prx2 & "<CodiceCup>" & CodiceCup & "</CodiceCup>" & vbCrLf
+                            TestoDaVisualizzare &= Prx3 & Prx2 & "<CodiceCUP>" & CodiceCup & "</CodiceCUP>" & vbCrLf
                         End If
                         If CodiceCig <> "" Then
                             TestoDaVisualizzare &= Prx3 & Prx2 & "<CodiceCIG>" & CodiceCig & "</CodiceCIG>" & vbCrLf
@@ -405,7 +405,7 @@ Partial Public Class zFatturePA
                         TestoDaVisualizzare &= Prx3 & Prx2 & "<IdDocumento>" & IdDocumento & "</IdDocumento>" & vbCrLf
                         TestoDaVisualizzare &= Prx3 & Prx2 & "<Data>" & Data & "</Data>" & vbCrLf
                         If NumItem <> "" Then TestoDaVisualizzare &= Prx3 & Prx2 & "<NumItem>" & NumItem & "</NumItem>" & vbCrLf
-                        If CodiceCup <> "" Then TestoDaVisualizzare &= Prx3 & Prx2 & "<CodiceCup>" & CodiceCup & "</CodiceCup>" & vbCrLf
+                        If CodiceCup <> "" Then TestoDaVisualizzare &= Prx3 & Prx2 & "<CodiceCUP>" & CodiceCup & "</CodiceCUP>" & vbCrLf
                         If CodiceCig <> "" Then TestoDaVisualizzare &= Prx3 & Prx2 & "<CodiceCIG>" & CodiceCig & "</CodiceCIG>" & vbCrLf
                         TestoDaVisualizzare &= Prx3 & Prx1 & "</DatiContratto>" & vbCrLf
                     End If
@@ -435,7 +435,7 @@ Partial Public Class zFatturePA
                         TestoDaVisualizzare &= Prx3 & Prx2 & "<IdDocumento>" & IdDocumento & "</IdDocumento>" & vbCrLf
                         TestoDaVisualizzare &= Prx3 & Prx2 & "<Data>" & Data & "</Data>" & vbCrLf
                         If NumItem <> "" Then TestoDaVisualizzare &= Prx3 & Prx2 & "<NumItem>" & NumItem & "</NumItem>" & vbCrLf
-                        If CodiceCup <> "" Then TestoDaVisualizzare &= Prx3 & Prx2 & "<CodiceCup>" & CodiceCup & "</CodiceCup>" & vbCrLf
+                        If CodiceCup <> "" Then TestoDaVisualizzare &= Prx3 & Prx2 & "<CodiceCUP>" & CodiceCup & "</CodiceCUP>" & vbCrLf
                         If CodiceCig <> "" Then TestoDaVisualizzare &= Prx3 & Prx2 & "<CodiceCIG>" & CodiceCig & "</CodiceCIG>" & vbCrLf
                         TestoDaVisualizzare &= Prx3 & Prx1 & "</DatiConvenzione>" & vbCrLf
                     End If
@@ -465,7 +465,7 @@ Partial Public Class zFatturePA
                         TestoDaVisualizzare &= Prx3 & Prx2 & "<IdDocumento>" & IdDocumento & "</IdDocumento>" & vbCrLf
                         TestoDaVisualizzare &= Prx3 & Prx2 & "<Data>" & Data & "</Data>" & vbCrLf
                         If NumItem <> "" Then TestoDaVisualizzare &= Prx3 & Prx2 & "<NumItem>" & NumItem & "</NumItem>" & vbCrLf
-                        If CodiceCup <> "" Then TestoDaVisualizzare &= Prx3 & Prx2 & "<CodiceCup>" & CodiceCup & "</CodiceCup>" & vbCrLf
+                        If CodiceCup <> "" Then TestoDaVisualizzare &= Prx3 & Prx2 & "<CodiceCUP>" & CodiceCup & "</CodiceCUP>" & vbCrLf
                         If CodiceCig <> "" Then TestoDaVisualizzare &= Prx3 & Prx2 & "<CodiceCIG>" & CodiceCig & "</CodiceCIG>" & vbCrLf
                         TestoDaVisualizzare &= Prx3 & Prx1 & "</DatiRicezione>" & vbCrLf
                     End If
@@ -495,7 +495,7 @@ Partial Public Class zFatturePA
                         TestoDaVisualizzare &= Prx3 & Prx2 & "<IdDocumento>" & IdDocumento & "</IdDocumento>" & vbCrLf
                         TestoDaVisualizzare &= Prx3 & Prx2 & "<Data>" & Data & "</Data>" & vbCrLf
                         If NumItem <> "" Then TestoDaVisualizzare &= Prx3 & Prx2 & "<NumItem>" & NumItem & "</NumItem>" & vbCrLf
-                        If CodiceCup <> "" Then TestoDaVisualizzare &= Prx3 & Prx2 & "<CodiceCup>" & CodiceCup & "</CodiceCup>" & vbCrLf
+                        If CodiceCup <> "" Then TestoDaVisualizzare &= Prx3 & Prx2 & "<CodiceCUP>" & CodiceCup & "</CodiceCUP>" & vbCrLf
                         If CodiceCig <> "" Then TestoDaVisualizzare &= Prx3 & Prx2 & "<CodiceCIG>" & CodiceCig & "</CodiceCIG>" & vbCrLf
                         TestoDaVisualizzare &= Prx3 & Prx1 & "</DatiFattureCollegate>" & vbCrLf
                     End If
@@ -749,11 +749,11 @@ Partial Public Class zFatturePA
                         ' DataGridView16 discounts are applied to it: "SC" subtracts Importo and
                         ' any other type adds it. For example, 100.00 with an SC of 10.00 gives
                         ' 90.00.
-                        Dim ValoreLinea As Double = DataGridView2.Item(20, I2).Value
+                        Dim ValoreLinea As Double = CDbl(DataGridView2.Item(20, I2).Value.ToString.Replace(".", ","))
                         Dim ImportoScontoLinea As Double = 0
                         For B = 0 To DataGridView16.RowCount - 1
                             If DataGridView2.Item(1, I2).Value = DataGridView16.Item(1, B).Value And DataGridView2.Item(3, I2).Value = DataGridView16.Item(2, B).Value Then
-                                ScontoLinea = DataGridView16.Item(5, B).Value
+                                ScontoLinea = CDbl(DataGridView16.Item(5, B).Value.ToString.Replace(".", ","))
                                 If DataGridView16.Item(3, B).Value = "SC" Then
                                     C = 1
                                     ValoreLinea = ValoreLinea - ScontoLinea
@@ -786,7 +786,7 @@ Partial Public Class zFatturePA
                             ' Commas become dots because the number turns into an SQL literal,
                             ' where a comma would split the value into two columns.
                             CCImponibile = NumeroConDecimali(ValoreLinea.ToString.Replace(",", "."))
-                            ImportoScontoLinea = ValoreLinea / 100 * DataGridView2.Item(12, I2).Value
+                            ImportoScontoLinea = ValoreLinea / 100 * CDbl(DataGridView2.Item(12, I2).Value.ToString.Replace(".", ","))
                             ValStr = NumeroConDecimali(ImportoScontoLinea.ToString.Replace(",", "."))
                             ' Numeric columns go into the statement as raw text and must already
                             ' use a dot as the decimal separator. Text columns have single quotes
@@ -864,8 +864,8 @@ Partial Public Class zFatturePA
                     cmd1 = New OleDb.OleDbCommand(CartellaSql, objConnectionFTPA)
                     Dim Dr1 As OleDbDataReader
                     Dr1 = cmd1.ExecuteReader()
-                    ' One DatiRiepilogo opens per distinct rate. A non-zero rate gets one set of
-                    ' totals; rate zero is split further by Natura.
+                    ' One DatiRiepilogo opens per distinct non-zero rate and per Natura at rate
+                    ' zero. A non-zero rate gets one set of totals.
                     For I2 = 0 To CountDaLoop - 1
                         TestoDaVisualizzare &= Prx3 & "<DatiRiepilogo>" & vbCrLf
                         Dr1.Read()
@@ -932,6 +932,7 @@ Partial Public Class zFatturePA
 
                                 For I10 = 0 To Count_Natura_Distinct - 1
                                     Dr1_0_pre_loop.Read()
+                                    If I10 > 0 Then TestoDaVisualizzare &= Prx3 & "</DatiRiepilogo>" & vbCrLf & Prx3 & "<DatiRiepilogo>" & vbCrLf
 
                                     ' Natura values have single quotes doubled before going into
                                     ' the SQL string.
@@ -1031,7 +1032,7 @@ Partial Public Class zFatturePA
                         If DataGridView21.Item(9, A).Value <> "" Then
                             TestoDaVisualizzare &= Prx3 & "<CodUfficioPostale>" & DataGridView21.Item(9, A).Value & "</CodUfficioPostale>" & vbCrLf
                         End If
-                        If DataGridView21.Item(4, A).Value <> "MP01" Or DataGridView21.Item(4, A).Value <> "MP16" Then
+                        If DataGridView21.Item(4, A).Value <> "MP01" And DataGridView21.Item(4, A).Value <> "MP16" Then
                             If DataGridView21.Item(10, A).Value <> "" Then
                                 TestoDaVisualizzare &= Prx3 & "<CognomeQuietanza>" & DataGridView21.Item(10, A).Value & "</CognomeQuietanza>" & vbCrLf
                             End If
@@ -1039,7 +1040,7 @@ Partial Public Class zFatturePA
                                 TestoDaVisualizzare &= Prx3 & "<NomeQuietanza>" & DataGridView21.Item(11, A).Value & "</NomeQuietanza>" & vbCrLf
                             End If
                             If DataGridView21.Item(12, A).Value <> "" Then
-                                TestoDaVisualizzare &= Prx3 & "<CFquietanza>" & DataGridView21.Item(12, A).Value & "</CFquietanza>" & vbCrLf
+                                TestoDaVisualizzare &= Prx3 & "<CFQuietanza>" & DataGridView21.Item(12, A).Value & "</CFQuietanza>" & vbCrLf
                             End If
                             If DataGridView21.Item(13, A).Value <> "" Then
                                 TestoDaVisualizzare &= Prx3 & "<TitoloQuietanza>" & DataGridView21.Item(13, A).Value & "</TitoloQuietanza>" & vbCrLf
