@@ -63,17 +63,17 @@ Partial Public Class FatturePA
         ' RadioButton1 picks between a company name and a person's name. Exactly one of the two
         ' forms goes into Anagrafica, never both.
         If RadioButton1.Checked = True Then
-            CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & Identato & "<Denominazione>" & TextBox13.Text & "</Denominazione>" & vbNewLine
+            CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & Identato & "<Denominazione>" & System.Security.SecurityElement.Escape(TextBox13.Text) & "</Denominazione>" & vbNewLine
         Else
             CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & Identato & "<Nome>" & TextBox14.Text & "</Nome>" & vbNewLine
             CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & Identato & "<Cognome>" & TextBox15.Text & "</Cognome>" & vbNewLine
-            ' Titolo and CodiceEORI are written only in the person branch. In the company branch
+            ' Titolo and CodEORI are written only in the person branch. In the company branch
             ' TextBox16 and TextBox17 are ignored even if filled.
             If TextBox16.Text <> "" Then
                 CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & Identato & "<Titolo>" & TextBox16.Text & "</Titolo>" & vbNewLine
             End If
             If TextBox17.Text <> "" Then
-                CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & Identato & "<CodiceEORI>" & TextBox17.Text & "</CodiceEORI>" & vbNewLine
+                CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & Identato & "<CodEORI>" & TextBox17.Text & "</CodEORI>" & vbNewLine
             End If
         End If
         CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & "</Anagrafica>" & vbNewLine
@@ -88,7 +88,7 @@ Partial Public Class FatturePA
         End If
         ' Both an empty field and the untouched "AAAA-MM-GG" placeholder count as no date.
         If TextBox21.Text <> "" And TextBox21.Text <> "AAAA-MM-GG" Then
-            CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & "<DataIscrizionealbo>" & TextBox21.Text & "</DataIscrizionealbo>" & vbNewLine
+            CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & "<DataIscrizioneAlbo>" & TextBox21.Text & "</DataIscrizioneAlbo>" & vbNewLine
         End If
         ' RegimeFiscale is always written, even when empty. The message below only warns, and the
         ' build carries on with the empty element.
@@ -181,7 +181,7 @@ Partial Public Class FatturePA
             End If
             CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & "<Anagrafica>" & vbNewLine
             If RadioButton3.Checked = True Then
-                CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & Identato & "<Denominazione>" & TextBox45.Text & "</Denominazione>" & vbNewLine
+                CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & Identato & "<Denominazione>" & System.Security.SecurityElement.Escape(TextBox45.Text) & "</Denominazione>" & vbNewLine
             Else
                 CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & Identato & "<Nome>" & TextBox46.Text & "</Nome>" & vbNewLine
                 CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & Identato & "<Cognome>" & TextBox47.Text & "</Cognome>" & vbNewLine
@@ -189,7 +189,7 @@ Partial Public Class FatturePA
                     CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & Identato & "<Titolo>" & TextBox48.Text & "</Titolo>" & vbNewLine
                 End If
                 If TextBox49.Text <> "" Then
-                    CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & Identato & "<CodiceEORI>" & TextBox49.Text & "</CodiceEORI>" & vbNewLine
+                    CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & Identato & "<CodEORI>" & TextBox49.Text & "</CodEORI>" & vbNewLine
                 End If
             End If
             CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & "</Anagrafica>" & vbNewLine
@@ -214,7 +214,7 @@ Partial Public Class FatturePA
         ' RadioButton5 chooses a company or person name for the buyer, by the same rule as the
         ' seller.
         If RadioButton5.Checked = True Then
-            CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & Identato & "<Denominazione>" & TextBox54.Text & "</Denominazione>" & vbNewLine
+            CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & Identato & "<Denominazione>" & System.Security.SecurityElement.Escape(TextBox54.Text) & "</Denominazione>" & vbNewLine
         Else
             CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & Identato & "<Nome>" & TextBox53.Text & "</Nome>" & vbNewLine
             CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & Identato & "<Cognome>" & TextBox52.Text & "</Cognome>" & vbNewLine
@@ -222,7 +222,7 @@ Partial Public Class FatturePA
                 CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & Identato & "<Titolo>" & TextBox51.Text & "</Titolo>" & vbNewLine
             End If
             If TextBox50.Text <> "" Then
-                CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & Identato & "<CodiceEORI>" & TextBox50.Text & "</CodiceEORI>" & vbNewLine
+                CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & Identato & "<CodEORI>" & TextBox50.Text & "</CodEORI>" & vbNewLine
             End If
         End If
         CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & "</Anagrafica>" & vbNewLine
@@ -257,7 +257,7 @@ Partial Public Class FatturePA
             End If
             CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & "<Anagrafica>" & vbNewLine
             If RadioButton7.Checked = True Then
-                CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & Identato & "<Denominazione>" & TextBox68.Text & "</Denominazione>" & vbNewLine
+                CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & Identato & "<Denominazione>" & System.Security.SecurityElement.Escape(TextBox68.Text) & "</Denominazione>" & vbNewLine
             Else
                 CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & Identato & "<Nome>" & TextBox67.Text & "</Nome>" & vbNewLine
                 CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & Identato & "<Cognome>" & TextBox66.Text & "</Cognome>" & vbNewLine
@@ -265,7 +265,7 @@ Partial Public Class FatturePA
                     CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & Identato & "<Titolo>" & TextBox65.Text & "</Titolo>" & vbNewLine
                 End If
                 If TextBox64.Text <> "" Then
-                    CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & Identato & "<CodiceEORI>" & TextBox64.Text & "</CodiceEORI>" & vbNewLine
+                    CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & Identato & "<CodEORI>" & TextBox64.Text & "</CodEORI>" & vbNewLine
                 End If
             End If
             CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & "</Anagrafica>" & vbNewLine
@@ -441,7 +441,7 @@ Partial Public Class FatturePA
                             CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & Identato & "<NumItem>" & tempcodCom & "</NumItem>" & vbNewLine
                         End If
                         If tempcUP <> "" Then
-                            CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & Identato & "<CodiceCup>" & tempcUP & "</CodiceCup>" & vbNewLine
+                            CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & Identato & "<CodiceCUP>" & tempcUP & "</CodiceCUP>" & vbNewLine
                         End If
                         If tempIdCodice <> "" Then
                             CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & Identato & "<CodiceCIG>" & tempIdCodice & "</CodiceCIG>" & vbNewLine
@@ -484,7 +484,7 @@ Partial Public Class FatturePA
                             CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & Identato & "<NumItem>" & tempcodCom & "</NumItem>" & vbNewLine
                         End If
                         If tempcUP <> "" Then
-                            CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & Identato & "<CodiceCup>" & tempcUP & "</CodiceCup>" & vbNewLine
+                            CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & Identato & "<CodiceCUP>" & tempcUP & "</CodiceCUP>" & vbNewLine
                         End If
                         If tempIdCodice <> "" Then
                             CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & Identato & "<CodiceCIG>" & tempIdCodice & "</CodiceCIG>" & vbNewLine
@@ -527,7 +527,7 @@ Partial Public Class FatturePA
                             CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & Identato & "<NumItem>" & tempcodCom & "</NumItem>" & vbNewLine
                         End If
                         If tempcUP <> "" Then
-                            CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & Identato & "<CodiceCup>" & tempcUP & "</CodiceCup>" & vbNewLine
+                            CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & Identato & "<CodiceCUP>" & tempcUP & "</CodiceCUP>" & vbNewLine
                         End If
                         If tempIdCodice <> "" Then
                             CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & Identato & "<CodiceCIG>" & tempIdCodice & "</CodiceCIG>" & vbNewLine
@@ -570,7 +570,7 @@ Partial Public Class FatturePA
                             CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & Identato & "<NumItem>" & tempcodCom & "</NumItem>" & vbNewLine
                         End If
                         If tempcUP <> "" Then
-                            CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & Identato & "<CodiceCup>" & tempcUP & "</CodiceCup>" & vbNewLine
+                            CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & Identato & "<CodiceCUP>" & tempcUP & "</CodiceCUP>" & vbNewLine
                         End If
                         If tempIdCodice <> "" Then
                             CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & Identato & "<CodiceCIG>" & tempIdCodice & "</CodiceCIG>" & vbNewLine
@@ -613,7 +613,7 @@ Partial Public Class FatturePA
                             CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & Identato & "<NumItem>" & tempcodCom & "</NumItem>" & vbNewLine
                         End If
                         If tempcUP <> "" Then
-                            CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & Identato & "<CodiceCup>" & tempcUP & "</CodiceCup>" & vbNewLine
+                            CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & Identato & "<CodiceCUP>" & tempcUP & "</CodiceCUP>" & vbNewLine
                         End If
                         If tempIdCodice <> "" Then
                             CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & Identato & "<CodiceCIG>" & tempIdCodice & "</CodiceCIG>" & vbNewLine
@@ -670,13 +670,13 @@ Partial Public Class FatturePA
                             CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & Identato & Identato & "<Nome>" & DataGridView14.Item(7, i).Value & "</Nome>" & vbNewLine
                             CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & Identato & Identato & "<Cognome>" & DataGridView14.Item(8, i).Value & "</Cognome>" & vbNewLine
                         End If
-                        ' Unlike the header parties, Titolo and CodiceEORI here are written in
+                        ' Unlike the header parties, Titolo and CodEORI here are written in
                         ' both branches when filled.
                         If DataGridView14.Item(9, i).Value <> "" Then
                             CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & Identato & Identato & "<Titolo>" & DataGridView14.Item(9, i).Value & "</Titolo>" & vbNewLine
                         End If
                         If DataGridView14.Item(10, i).Value <> "" Then
-                            CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & Identato & Identato & "<CodiceEORI>" & DataGridView14.Item(10, i).Value & "</CodiceEORI>" & vbNewLine
+                            CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & Identato & Identato & "<CodEORI>" & DataGridView14.Item(10, i).Value & "</CodEORI>" & vbNewLine
                         End If
                         CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & Identato & Identato & "</Anagrafica>" & vbNewLine
                         If DataGridView14.Item(11, i).Value <> "" Then
@@ -906,7 +906,7 @@ Partial Public Class FatturePA
                         Arrotondamento = 0
                         ' Column 20 is the taxable amount as stored. It is adjusted below by the
                         ' same DataGridView16 rows that change PrezzoTotale.
-                        ImponibileImporto = DataGridView2.Item(20, i).Value
+                        ImponibileImporto = DataGridView2.Item(20, i).Value.ToString.Replace(".", ",")
                         Imposta = 0
                         ' SpeseLinea records whether any discount or markup row matched: 1 if the
                         ' last match was "SC", 2 otherwise. Only its being non-zero is used.
@@ -915,7 +915,7 @@ Partial Public Class FatturePA
                             ' applied at once, so several rows add up. For example, 100 with two
                             ' "SC" rows of 10 and 5 gives 85.
                             If DataGridView2.Item(1, i).Value = DataGridView16.Item(1, k).Value And DataGridView2.Item(3, i).Value = DataGridView16.Item(2, k).Value Then
-                                Arrotondamento = DataGridView16.Item(5, k).Value
+                                Arrotondamento = DataGridView16.Item(5, k).Value.ToString.Replace(".", ",")
                                 If DataGridView16.Item(3, k).Value = "SC" Then
                                     SpeseLinea = 1
                                     ImponibileImporto = ImponibileImporto - Arrotondamento
@@ -947,7 +947,7 @@ Partial Public Class FatturePA
                             Dim ArroRR As String = NumeroConDecimali(ImponibileImporto.ToString.Replace(",", "."))
                             ' Imposta is the rate percentage of the adjusted taxable amount. For
                             ' example, 90 at rate 10 gives (90 / 100) * 10 = 9.
-                            Imposta = ((ImponibileImporto / 100) * DataGridView2.Item(12, i).Value)
+                            Imposta = ((ImponibileImporto / 100) * DataGridView2.Item(12, i).Value.ToString.Replace(".", ","))
                             Dim Impost_ As String = NumeroConDecimali(Imposta.ToString.Replace(",", "."))
 
                             cmdFatturaPA = cmdFatturaPA & "(" & DataGridView2.Item(0, i).Value & "," & DataGridView2.Item(1, i).Value & "," & DataGridView2.Item(3, i).Value & "," & DataGridView2.Item(16, i).Value & ",'" & DataGridView2.Item(17, i).Value.ToString.Replace("'", "''") & "'," & DataGridView2.Item(18, i).Value & "," & DataGridView2.Item(19, i).Value & "," & ArroRR & "," & Impost_ & ",'" & DataGridView2.Item(22, i).Value.ToString.Replace("'", "''") & "','" & DataGridView2.Item(23, i).Value.ToString.Replace("'", "''") & "')"
@@ -1198,7 +1198,7 @@ Partial Public Class FatturePA
                         If DataGridView21.Item(9, i).Value <> "" Then
                             CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & "<CodUfficioPostale>" & DataGridView21.Item(9, i).Value & "</CodUfficioPostale>" & vbNewLine
                         End If
-                        If DataGridView21.Item(4, i).Value <> "MP01" Or DataGridView21.Item(4, i).Value <> "MP16" Then
+                        If DataGridView21.Item(4, i).Value <> "MP01" And DataGridView21.Item(4, i).Value <> "MP16" Then
                             If DataGridView21.Item(10, i).Value <> "" Then
                                 CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & "<CognomeQuietanza>" & DataGridView21.Item(10, i).Value & "</CognomeQuietanza>" & vbNewLine
                             End If
@@ -1206,7 +1206,7 @@ Partial Public Class FatturePA
                                 CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & "<NomeQuietanza>" & DataGridView21.Item(11, i).Value & "</NomeQuietanza>" & vbNewLine
                             End If
                             If DataGridView21.Item(12, i).Value <> "" Then
-                                CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & "<CFquietanza>" & DataGridView21.Item(12, i).Value & "</CFquietanza>" & vbNewLine
+                                CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & "<CFQuietanza>" & DataGridView21.Item(12, i).Value & "</CFQuietanza>" & vbNewLine
                             End If
                             If DataGridView21.Item(13, i).Value <> "" Then
                                 CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & "<TitoloQuietanza>" & DataGridView21.Item(13, i).Value & "</TitoloQuietanza>" & vbNewLine
