@@ -873,11 +873,11 @@ Partial Public Class FatturePA
                         ' changes it by its amount (column 5): "SC" subtracts and any other type
                         ' adds. Example: 200 with SC 20 and MG 5 becomes 185. AggDescri only
                         ' records that at least one adjustment was applied.
-                        TotLinea = DataGridView2.Item(20, ii).Value
+                        TotLinea = DataGridView2.Item(20, ii).Value.ToString.Replace(".", ",")
                         IMPORTOsca = 0
                         For i000 = 0 To DataGridView16.RowCount - 1
                             If DataGridView2.Item(1, ii).Value = DataGridView16.Item(1, i000).Value And DataGridView2.Item(3, ii).Value = DataGridView16.Item(2, i000).Value Then 'SCONTOIND
-                                SCONTOind = DataGridView16.Item(5, i000).Value
+                                SCONTOind = DataGridView16.Item(5, i000).Value.ToString.Replace(".", ",")
                                 If DataGridView16.Item(3, i000).Value = "SC" Then
                                     AggDescri = 1
                                     TotLinea = TotLinea - SCONTOind
@@ -911,7 +911,7 @@ Partial Public Class FatturePA
                         If AggDescri <> 0 Then
 
                             ValStr11 = NumeroConDecimali(TotLinea.ToString.Replace(",", "."))
-                            IMPORTOsca = (TotLinea / 100) * DataGridView2.Item(12, ii).Value
+                            IMPORTOsca = (TotLinea / 100) * DataGridView2.Item(12, ii).Value.ToString.Replace(".", ",")
                             ValStr22 = NumeroConDecimali(IMPORTOsca.ToString.Replace(",", "."))
 
 
