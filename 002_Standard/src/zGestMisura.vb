@@ -55,7 +55,7 @@ Public Class zGestMisura
         ' keeps an empty table from raising an error. The loop then fills the rows by index.
         If quanteTip > 0 Then Me.DataGridView1.Rows.Add(quanteTip)
         For r As Integer = 0 To quanteTip - 1
-            objDataReader.Read()
+            If Not objDataReader.Read() Then Exit For
             Me.DataGridView1.Rows(r).Cells(0).Value = objDataReader.Item(0).ToString
         Next
         objDataReader.Close()
@@ -86,6 +86,7 @@ error_:      'se rileva un errore segnala l'errore rilevato.
             Button3.Enabled = False
             ' Selecting a row disables Salva Nuova until TextBox2 changes again.
             TextBox1.Text = DataGridView1.CurrentRow.Cells(0).Value.ToString
+            If TextBox2.Text <> "" Then Button2.Enabled = True
             Button1.Enabled = True
         Else
             Button1.Enabled = False
@@ -95,8 +96,7 @@ error_:      'se rileva un errore segnala l'errore rilevato.
 
     Private Sub TextBox2_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox2.TextChanged
         ' Modifica needs both a selected name and a new name, while Salva Nuova needs only the new
-        ' name. Button2 is re-evaluated only when TextBox2 changes, so a row must be selected
-        ' before typing.
+        ' name. Selecting a row after typing also enables Modifica.
         If Me.TextBox2.Text <> "" Then
             If Me.TextBox1.Text <> "" Then
                 Me.Button2.Enabled = True
@@ -159,6 +159,14 @@ error_:      'se rileva un errore segnala l'errore rilevato.
 
         Dim objCommand As MySqlCommand
         Dim objDataReader As MySqlDataAdapter
+        ' The rename happens only when no other row already has the new name.
+        objCommand = New MySqlCommand("SELECT count(*) FROM Misura WHERE Nome=@Nome", objConnection)
+        objCommand.Parameters.AddWithValue("@Nome", Me.TextBox2.Text)
+        If CInt(objCommand.ExecuteScalar()) > 0 And StrComp(Me.TextBox1.Text, Me.TextBox2.Text, CompareMethod.Text) <> 0 Then
+            MsgBox("L'unità di misura è già presente.", MsgBoxStyle.Exclamation)
+            If Me.objConnection.State = ConnectionState.Open Then Me.objConnection.Close()
+            Exit Sub
+        End If
         Dim cmdString = "UPDATE Misura SET Nome=@NuovoNome WHERE Nome=@Nome"
         objCommand = New MySqlCommand(cmdString, objConnection)
         objCommand.Parameters.AddWithValue("@NuovoNome", Me.TextBox2.Text)
@@ -184,6 +192,7 @@ error_:      'se rileva un errore segnala l'errore rilevato.
     End Sub
 
     Private Sub cancella()
+        Me.Button1.Enabled = False
         Me.TextBox1.Text = ""
         Me.TextBox2.Text = ""
     End Sub
