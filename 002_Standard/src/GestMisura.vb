@@ -32,11 +32,11 @@ Public Class GestMisura
         ' by index.
         If conta > 0 Then DataGridView1.Rows.Add(conta)
 
-        ' The loop assumes the second query returns at least conta rows, as counted by the first
-        ' query.
+        ' The loop reads at most conta rows, as counted by the first query, and stops early if the
+        ' second query returns fewer.
         For i As Integer = 0 To conta - 1
 
-            Rdr8.Read()
+            If Not Rdr8.Read() Then Exit For
             DataGridView1.Rows(i).Cells(0).Value = Rdr8.Item(0).ToString
 
         Next
@@ -69,6 +69,7 @@ L0:
             ' changes.
             Button3.Enabled = False
             TextBox1.Text = DataGridView1.CurrentRow.Cells(0).Value.ToString
+            If TextBox2.Text <> "" Then Button2.Enabled = True
             Button1.Enabled = True
         Else
             Button1.Enabled = False
@@ -138,6 +139,14 @@ L0:
         If objConnection.State = ConnectionState.Closed Then
             objConnection.Open()
         End If
+        ' The rename happens only when no other row already has the new name.
+        Dim conta As New OleDb.OleDbCommand("SELECT count(*) FROM Misura WHERE Nome=?", objConnection)
+        conta.Parameters.AddWithValue("?", TextBox2.Text)
+        If CInt(conta.ExecuteScalar) > 0 And StrComp(TextBox1.Text, TextBox2.Text, CompareMethod.Text) <> 0 Then
+            MsgBox("L'unità di misura è già presente.", MsgBoxStyle.Exclamation)
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
+            Exit Sub
+        End If
         ' OleDb binds ? parameters by position, so the new name must be added before the old one.
         Dim SQL = "UPDATE Misura SET Nome=? WHERE Nome=?"
         Dim insertCommand As New OleDb.OleDbCommand(SQL, objConnection)
@@ -163,6 +172,7 @@ L0:
         End If
     End Sub
     Private Sub cancella()
+        Button1.Enabled = False
         TextBox1.Text = ""
         TextBox2.Text = ""
     End Sub
