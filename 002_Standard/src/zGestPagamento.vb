@@ -59,10 +59,10 @@ Public Class zGestPagamento
             DataGridView1.Rows.Add(conta)
         End If
 
-        ' Fills rows in reader order and reads exactly conta rows. When conta is 0 the loop does
+        ' Fills rows in reader order and reads at most conta rows. When conta is 0 the loop does
         ' not run.
         For i = 0 To conta - 1
-            rs.Read()
+            If Not rs.Read() Then Exit For
             DataGridView1.Rows(i).Cells(0).Value = rs.Item(0).ToString()
         Next
 
@@ -111,6 +111,7 @@ Xgest_Error:
             Button3.Enabled = False
             ' The read-only TextBox1 holds the name that Modifica and Elimina use as their key.
             TextBox1.Text = DataGridView1.CurrentRow.Cells(0).Value.ToString
+            If TextBox2.Text <> "" Then Button2.Enabled = True
             Button1.Enabled = True
         Else
             Button1.Enabled = False
@@ -260,6 +261,7 @@ Xgest_Error:
     ''' Clears both boxes so no stale selection stays usable after a change.
     ''' </summary>
     Private Sub cancella()
+        Button1.Enabled = False
         TextBox1.Text = ""
         TextBox2.Text = ""
     End Sub
