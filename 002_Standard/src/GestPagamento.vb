@@ -42,9 +42,9 @@ Public Class GestPagamento
             DataGridView1.Rows.Add(ID)
         End If
         ' Rows are filled by index from 0, which relies on the grid having been cleared above.
-        ' Exactly ID names are read, one per preallocated row.
+        ' At most ID names are read, one per preallocated row.
         For i = 0 To ID - 1
-            objReader.Read()
+            If Not objReader.Read() Then Exit For
             DataGridView1.Rows(i).Cells(0).Value = objReader.Item(0).ToString
 
         Next
@@ -72,6 +72,7 @@ no:
         If DataGridView1.CurrentRow.Index <> DataGridView1.RowCount - 1 Then
             Button3.Enabled = False
             TextBox1.Text = DataGridView1.CurrentRow.Cells(0).Value.ToString
+            If TextBox2.Text <> "" Then Button2.Enabled = True
             Button1.Enabled = True
         Else
             Button1.Enabled = False
@@ -176,6 +177,7 @@ no:
 
     Private Sub cancella()
         ' Emptying TextBox2 raises TextChanged, which disables Modifica and Salva Nuova.
+        Button1.Enabled = False
         TextBox1.Text = ""
         TextBox2.Text = ""
     End Sub
