@@ -53,10 +53,10 @@ Public Class GestArtIva
         End If
 
 
-        ' Reads exactly size rows in the order the provider returns them, since the select has no
+        ' Reads at most size rows in the order the provider returns them, since the select has no
         ' ORDER BY.
         For i = 0 To size - 1
-            rdr.Read()
+            If Not rdr.Read() Then Exit For
             DataGridView1.Rows(i).Cells(0).Value = rdr.Item(0).ToString
         Next
 
@@ -99,9 +99,13 @@ Errori:
             Dim rdr As OleDbDataReader
             rdr = cmd.ExecuteReader
 
-            rdr.Read()
-            TextBox4.Text = rdr.Item(0).ToString
-            TextBox3.Text = rdr.Item(0).ToString
+            If rdr.Read() Then
+                TextBox4.Text = rdr.Item(0).ToString
+                TextBox3.Text = rdr.Item(0).ToString
+            Else
+                TextBox4.Text = ""
+                TextBox3.Text = ""
+            End If
             rdr.Close()
 
             If objConnection.State = ConnectionState.Open Then
@@ -197,6 +201,7 @@ Errori:
     End Sub
     Private Sub cancella()
 
+        Button1.Enabled = False
         TextBox1.Text = ""
         TextBox2.Text = ""
         TextBox3.Text = ""
