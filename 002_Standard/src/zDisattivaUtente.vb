@@ -42,10 +42,10 @@ Partial Public Class zDisattivaUtente
         Dim command1 As New MySqlCommand(SqlString, objConnection)
         Dim reader1 As MySqlDataReader = command1.ExecuteReader
         Dim j As Integer
-        ' This reads exactly totrec rows because the count query and this query share the same
-        ' WHERE clause.
+        ' This reads at most totrec rows, as the count query and this query share the same WHERE
+        ' clause, and stops early if a user is deactivated in between.
         For j = 0 To totrec - 1
-            reader1.Read()
+            If Not reader1.Read() Then Exit For
             ListBox1.Items.Add(reader1.Item(1) & " " & reader1.Item(2) & "    Ruolo : " & reader1.Item(4) & " ")
             ' memo(j) holds the ID of the user shown at list index j, so the click handler can map
             ' SelectedIndex back to a row.
