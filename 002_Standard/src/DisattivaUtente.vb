@@ -34,7 +34,7 @@ Public Class DisattivaUtente
         Dim strSQL As String
 
         ' This count must use the same WHERE clause as the query below, because the loop reads
-        ' exactly num rows and stores one ID per list item.
+        ' at most num rows and stores one ID per list item.
         strSQL = "SELECT Count(*) FROM Utente WHERE Ruolo <> 'Amministratore' AND Attivo='SI'"
         ObjCommand = New OleDb.OleDbCommand(strSQL, objConnection)
         afterread = ObjCommand.ExecuteReader
@@ -47,7 +47,7 @@ Public Class DisattivaUtente
         MydataReader = ObjCommand2.ExecuteReader
 
         For j As Integer = 0 To num - 1
-            MydataReader.Read()
+            If Not MydataReader.Read() Then Exit For
             ListBox1.Items.Add(MydataReader.Item(1) & " " & MydataReader.Item(2) & "    " & "Ruolo : " & MydataReader.Item(4) & " ")
             ' memo(j) holds the ID (column 0) of the user shown at list position j, so a selected
             ' index maps straight to a user ID.
