@@ -218,6 +218,7 @@ Public Class DettagliMontatura
         Dim QuintaSpunta As String = ""
         Dim sSql1 As String
         Dim Messaggio As String = ""
+        Try
         If objConnection.State = ConnectionState.Closed Then
             objConnection.Open()
         End If
@@ -435,12 +436,14 @@ Public Class DettagliMontatura
         If objConnection.State = ConnectionState.Open Then
             objConnection.Close()
         End If
-        ' There is no error handling. If a command throws, the exception leaves this method before
-        ' the message is shown.
+        ' Errors are not caught. If a command throws, the exception leaves this method before
+        ' the message is shown, once the connection has been closed.
         MsgBox("Dettagli Salvati.")
+        Finally
         If objConnection.State = ConnectionState.Open Then
             objConnection.Close()
         End If
+        End Try
     End Sub
 
 End Class
