@@ -223,7 +223,7 @@ Public Class GestioneOfferte
             Dim com As String = sSQL
             objCommand = New OleDbCommand(com, objConnection)
             objReader = objCommand.ExecuteReader()
-            objReader.Read()
+            If objReader.Read() Then
             Try
                 TextBox76.Text = objReader(21).ToString
                 PictureBox1.Load(objReader(21).ToString)
@@ -254,6 +254,7 @@ Public Class GestioneOfferte
             TextBox29.Text = objReader(17).ToString
             TextBox28.Text = objReader(18).ToString
             TextBox27.Text = objReader(19).ToString
+            End If
 
 
             objReader.Close()
