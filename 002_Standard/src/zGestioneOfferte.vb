@@ -207,7 +207,7 @@ Public Class zGestioneOfferte
             myCommand = New MySqlCommand(sSql, objConnection)
             myCommand.Parameters.AddWithValue("@id", TextBox86.Text)
             myReader = myCommand.ExecuteReader()
-            myReader.Read()
+            If myReader.Read() Then
             Try
                 ' Fields are read by position, so the table's column order must stay as follows. 0
                 ' is ID, 1 is CodiceOfferta, 2 is Titolo. 3-8, 9-14 and 15-20 hold Titolo, Codice,
@@ -240,6 +240,7 @@ Public Class zGestioneOfferte
             TextBox29.Text = myReader(17).ToString()
             TextBox28.Text = myReader(18).ToString()
             TextBox27.Text = myReader(19).ToString()
+            End If
             myReader.Close()
 
             If objConnection.State = ConnectionState.Open Then
