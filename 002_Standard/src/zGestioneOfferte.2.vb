@@ -225,7 +225,7 @@ Public Class zGestioneOfferte
             objCommand = New MySqlCommand(strsql, objConnection)
             objCommand.Parameters.AddWithValue("@ID", TextBox86.Text)
             objReader = objCommand.ExecuteReader()
-            objReader.Read()
+            If objReader.Read() Then
 
             Try
                 TextBox76.Text = objReader(21).ToString
@@ -256,6 +256,7 @@ Public Class zGestioneOfferte
             TextBox29.Text = objReader(17).ToString
             TextBox28.Text = objReader(18).ToString
             TextBox27.Text = objReader(19).ToString
+            End If
 
             objReader.Close()
 
