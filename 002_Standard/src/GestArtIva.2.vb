@@ -58,7 +58,7 @@ Riempi:
 
         Dim i As Integer
         For i = 0 To conta - 1
-            myReader.Read()
+            If Not myReader.Read() Then Exit For
             DataGridView1.Rows(i).Cells(0).Value = myReader(0).ToString()
 
         Next i
