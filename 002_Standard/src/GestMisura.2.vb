@@ -41,10 +41,10 @@ Public Class GestMisura
         If RecordCount > 0 Then
             DataGridView1.Rows.Add(RecordCount)
         End If
-        ' Each pass reads one row, so the fill depends on the second query returning at least as
-        ' many rows as the count.
+        ' Each pass reads one row, and the fill stops early if the second query returns fewer rows
+        ' than the count.
         For i = 0 To RecordCount - 1
-            drReader.Read()
+            If Not drReader.Read() Then Exit For
             DataGridView1.Rows(i).Cells(0).Value = drReader(0).ToString()
         Next
         drReader.Close()
