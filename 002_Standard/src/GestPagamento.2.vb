@@ -55,10 +55,10 @@ Public Class GestPagamento
             Me.DataGridView1.Rows.Add(tot)
         End If
 
-        ' This assumes both queries see the same number of rows. If fewer names come back, Read
-        ' returns False and reading the value raises an error.
+        ' This assumes both queries see the same number of rows. If fewer names come back, the
+        ' fill stops at the last one.
         For i As Integer = 0 To tot - 1 Step 1
-            lettore.Read()
+            If Not lettore.Read() Then Exit For
             Me.DataGridView1.Rows.Item(i).Cells(0).Value = lettore(0).ToString
         Next
         lettore.Close()
