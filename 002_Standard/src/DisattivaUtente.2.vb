@@ -47,10 +47,10 @@ Public Class DisattivaUtente
         sqlstring = "SELECT * FROM Utente WHERE Ruolo <> 'Amministratore' AND Attivo='SI'"
         objCommand1 = New OleDbCommand(sqlstring, objConnection)
         objReader1 = objCommand1.ExecuteReader()
-        ' Reads exactly the number of rows counted above with the same filter, filling list item j
+        ' Reads at most the number of rows counted above with the same filter, filling list item j
         ' and memo(j) together.
         For j = 0 To objCount - 1
-            objReader1.Read()
+            If Not objReader1.Read() Then Exit For
             ListBox1.Items.Add(objReader1(1) & " " & objReader1(2) & "    Ruolo : " & objReader1(4) & " ")
             memo(j) = objReader1(0)
         Next
