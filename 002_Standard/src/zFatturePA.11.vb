@@ -52,6 +52,7 @@ Partial Public Class zFatturePA
 
     Private Sub Button71_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button71.Click
 
+        If DataGridView23.CurrentRow Is Nothing Then Exit Sub
         Dim RigheNote() As String = DataGridView23.Item(12, DataGridView23.CurrentRow.Index).Value.ToString().Split(vbCrLf)
         NumeroRighe = RigheNote.GetLength(0)
 
@@ -66,6 +67,7 @@ Partial Public Class zFatturePA
             NumPagine = Int(1 + (NumeroRighe / 43) - 0.01)
         End If
 
+        If PrintPreviewDialog1 IsNot Nothing Then PrintPreviewDialog1.Dispose()
         PrintPreviewDialog1 = New PrintPreviewDialog
         PrintPreviewDialog1.Document = PrintDocument1
         ' The printer named in Principale.TextBox8 is used when it is filled in. Otherwise the
@@ -128,6 +130,7 @@ Partial Public Class zFatturePA
 
     Private Sub Button70_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button70.Click
 
+        If DataGridView23.CurrentRow Is Nothing Then Exit Sub
         Dim RigheNote() As String = DataGridView23.Item(13, DataGridView23.CurrentRow.Index).Value.ToString().Split(vbCrLf)
         NumeroRighe = RigheNote.GetLength(0)
 
@@ -139,6 +142,7 @@ Partial Public Class zFatturePA
             NumPagine = Int(1 + (NumeroRighe / 43) - 0.01)
         End If
 
+        If PrintPreviewDialog1 IsNot Nothing Then PrintPreviewDialog1.Dispose()
         PrintPreviewDialog1 = New PrintPreviewDialog
         PrintPreviewDialog1.Document = PrintDocument2
         If Principale.TextBox8.Text <> "" Then
