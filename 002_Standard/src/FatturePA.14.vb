@@ -237,6 +237,7 @@ Partial Public Class FatturePA
 
         ' Column 12 is split on carriage returns to count lines; Split always returns at least one
         ' element.
+        If DataGridView23.CurrentRow Is Nothing Then Exit Sub
         Dim qwer As String = DataGridView23.Item(12, DataGridView23.CurrentRow.Index).Value.ToString
         Dim linee1() As String = qwer.Split(Chr(13))
         NumeroRighe = linee1.GetLength(0)
@@ -253,6 +254,7 @@ Partial Public Class FatturePA
 
         ' A new preview dialog is created each time; the printer named in Principale.TextBox8 is
         ' used when set, otherwise the document's default.
+        If PrintPreviewDialog1 IsNot Nothing Then PrintPreviewDialog1.Dispose()
         PrintPreviewDialog1 = New PrintPreviewDialog
         PrintPreviewDialog1.Document = PrintDocument1
         If Not Principale.TextBox8.Text = "" Then
@@ -268,6 +270,7 @@ Partial Public Class FatturePA
         End If
 
         ' Same as Button71_Click, but reads column 13 and previews PrintDocument2.
+        If DataGridView23.CurrentRow Is Nothing Then Exit Sub
         Dim qwer As String = DataGridView23.Item(13, DataGridView23.CurrentRow.Index).Value.ToString
         Dim linee1() As String = qwer.Split(Chr(13))
         NumeroRighe = linee1.GetLength(0)
@@ -280,6 +283,7 @@ Partial Public Class FatturePA
             NumPagine = Int(1 + (NumeroRighe / 43) - 0.01)
         End If
 
+        If PrintPreviewDialog1 IsNot Nothing Then PrintPreviewDialog1.Dispose()
         PrintPreviewDialog1 = New PrintPreviewDialog
         PrintPreviewDialog1.Document = PrintDocument2
         If Not Principale.TextBox8.Text = "" Then
