@@ -127,9 +127,9 @@ Partial Public Class zFatturePA
     ''' button are ignored.
     ''' </summary>
     Private Sub DataGridView1_CellMouseDown(sender As Object, e As DataGridViewCellMouseEventArgs) Handles DataGridView1.CellMouseDown
-        If e.Button = MouseButtons.Right AndAlso DataGridView1.CurrentRow IsNot Nothing Then
-            If MsgBox("ATTENZIONE!!!" & vbCrLf & "Eliminare i Dati generali della fattura ID=" & DataGridView1.Item(1, DataGridView1.CurrentRow.Index).Value & "?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
-                DataGridView1.Rows.RemoveAt(DataGridView1.CurrentRow.Index)
+        If e.Button = MouseButtons.Right AndAlso e.RowIndex >= 0 Then
+            If MsgBox("ATTENZIONE!!!" & vbCrLf & "Eliminare i Dati generali della fattura ID=" & DataGridView1.Item(1, e.RowIndex).Value & "?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
+                DataGridView1.Rows.RemoveAt(e.RowIndex)
             End If
         End If
     End Sub
@@ -216,9 +216,9 @@ Partial Public Class zFatturePA
     End Sub
 
     Private Sub DataGridView6_CellMouseDown(sender As Object, e As DataGridViewCellMouseEventArgs) Handles DataGridView6.CellMouseDown
-        If e.Button = MouseButtons.Right AndAlso DataGridView6.CurrentRow IsNot Nothing Then
-            If MsgBox("ATTENZIONE!!!" & vbCrLf & "Eliminare lo Sconto/Maggiorazione dei Dati Generali ID_Riga " & DataGridView6.Item(0, DataGridView6.CurrentRow.Index).Value & "?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
-                DataGridView6.Rows.RemoveAt(DataGridView6.CurrentRow.Index)
+        If e.Button = MouseButtons.Right AndAlso e.RowIndex >= 0 Then
+            If MsgBox("ATTENZIONE!!!" & vbCrLf & "Eliminare lo Sconto/Maggiorazione dei Dati Generali ID_Riga " & DataGridView6.Item(0, e.RowIndex).Value & "?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
+                DataGridView6.Rows.RemoveAt(e.RowIndex)
             End If
         End If
     End Sub
@@ -272,9 +272,9 @@ Partial Public Class zFatturePA
     End Sub
 
     Private Sub DataGridView5_CellMouseDown(sender As Object, e As DataGridViewCellMouseEventArgs) Handles DataGridView5.CellMouseDown
-        If e.Button = MouseButtons.Right AndAlso DataGridView5.CurrentRow IsNot Nothing Then
-            If MsgBox("ATTENZIONE!!!" & vbCrLf & "Eliminare la Cassa Previdenziale ID_Riga " & DataGridView5.Item(0, DataGridView5.CurrentRow.Index).Value & "?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
-                DataGridView5.Rows.RemoveAt(DataGridView5.CurrentRow.Index)
+        If e.Button = MouseButtons.Right AndAlso e.RowIndex >= 0 Then
+            If MsgBox("ATTENZIONE!!!" & vbCrLf & "Eliminare la Cassa Previdenziale ID_Riga " & DataGridView5.Item(0, e.RowIndex).Value & "?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
+                DataGridView5.Rows.RemoveAt(e.RowIndex)
             End If
         End If
     End Sub
@@ -473,9 +473,9 @@ Partial Public Class zFatturePA
     End Sub
 
     Private Sub DataGridView2_CellMouseDown(sender As Object, e As DataGridViewCellMouseEventArgs) Handles DataGridView2.CellMouseDown
-        If e.Button = MouseButtons.Right AndAlso DataGridView2.CurrentRow IsNot Nothing Then
-            If MsgBox("ATTENZIONE!!!" & vbCrLf & "Eliminare i Dettagli Linea ID_Riga " & DataGridView2.Item(0, DataGridView2.CurrentRow.Index).Value & "?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
-                DataGridView2.Rows.RemoveAt(DataGridView2.CurrentRow.Index)
+        If e.Button = MouseButtons.Right AndAlso e.RowIndex >= 0 Then
+            If MsgBox("ATTENZIONE!!!" & vbCrLf & "Eliminare i Dettagli Linea ID_Riga " & DataGridView2.Item(0, e.RowIndex).Value & "?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
+                DataGridView2.Rows.RemoveAt(e.RowIndex)
                 ' Dopo aver eliminato un dettaglio, lo ID_Linea viene reinizializzato
                 AssegnaNumeroDettaglioLinea()
             End If
@@ -575,9 +575,9 @@ Partial Public Class zFatturePA
     End Sub
 
     Private Sub DataGridView3_CellMouseDown(sender As Object, e As DataGridViewCellMouseEventArgs) Handles DataGridView3.CellMouseDown
-        If e.Button = MouseButtons.Right AndAlso DataGridView3.CurrentRow IsNot Nothing Then
-            If MsgBox("ATTENZIONE!!!" & vbCrLf & "Eliminare il Codice Articolo ID_Riga " & DataGridView3.Item(0, DataGridView3.CurrentRow.Index).Value & "?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
-                DataGridView3.Rows.RemoveAt(DataGridView3.CurrentRow.Index)
+        If e.Button = MouseButtons.Right AndAlso e.RowIndex >= 0 Then
+            If MsgBox("ATTENZIONE!!!" & vbCrLf & "Eliminare il Codice Articolo ID_Riga " & DataGridView3.Item(0, e.RowIndex).Value & "?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
+                DataGridView3.Rows.RemoveAt(e.RowIndex)
             End If
         End If
     End Sub
