@@ -161,11 +161,10 @@ Partial Public Class zFatturePA
         Exit Sub
     End Sub
     Private Sub DataGridView12_CellMouseDown(sender As Object, e As DataGridViewCellMouseEventArgs) Handles DataGridView12.CellMouseDown
-        If e.Button = Windows.Forms.MouseButtons.Right AndAlso DataGridView12.CurrentRow IsNot Nothing Then
-            ' The row removed is CurrentRow, which right-click does not move. It can differ from
-            ' the row under the pointer.
-            If MsgBox("ATTENZIONE!!!" + vbCrLf + "Eliminare Dati SAL ID_Riga " & Me.DataGridView12.Item(0, Me.DataGridView12.CurrentRow.Index).Value & "?", MsgBoxStyle.YesNo) = vbYes Then
-                DataGridView12.Rows.RemoveAt(Me.DataGridView12.CurrentRow.Index)
+        If e.Button = Windows.Forms.MouseButtons.Right AndAlso e.RowIndex >= 0 Then
+            ' The row removed is the one under the pointer; right-click does not move CurrentRow.
+            If MsgBox("ATTENZIONE!!!" + vbCrLf + "Eliminare Dati SAL ID_Riga " & Me.DataGridView12.Item(0, e.RowIndex).Value & "?", MsgBoxStyle.YesNo) = vbYes Then
+                DataGridView12.Rows.RemoveAt(e.RowIndex)
             End If
         End If
     End Sub
@@ -228,18 +227,18 @@ Partial Public Class zFatturePA
         Exit Sub
     End Sub
     Private Sub DataGridView19_CellMouseDown(sender As Object, e As DataGridViewCellMouseEventArgs) Handles DataGridView19.CellMouseDown
-        If e.Button = Windows.Forms.MouseButtons.Right AndAlso DataGridView19.CurrentRow IsNot Nothing Then
-            If MsgBox("ATTENZIONE!!!" + vbCrLf + "Eliminare Dati Veicoli ID_Riga " & Me.DataGridView19.Item(0, Me.DataGridView19.CurrentRow.Index).Value & "?", MsgBoxStyle.YesNo) = vbYes Then
-                DataGridView19.Rows.RemoveAt(Me.DataGridView19.CurrentRow.Index)
+        If e.Button = Windows.Forms.MouseButtons.Right AndAlso e.RowIndex >= 0 Then
+            If MsgBox("ATTENZIONE!!!" + vbCrLf + "Eliminare Dati Veicoli ID_Riga " & Me.DataGridView19.Item(0, e.RowIndex).Value & "?", MsgBoxStyle.YesNo) = vbYes Then
+                DataGridView19.Rows.RemoveAt(e.RowIndex)
             End If
         End If
     End Sub
     Private Sub DataGridView13_CellMouseDown(sender As Object, e As DataGridViewCellMouseEventArgs) Handles DataGridView13.CellMouseDown
-        If e.Button = Windows.Forms.MouseButtons.Right AndAlso DataGridView13.CurrentRow IsNot Nothing Then
+        If e.Button = Windows.Forms.MouseButtons.Right AndAlso e.RowIndex >= 0 Then
             ' Removing a DDT does not remove carrier rows that already refer to its number. Only
             ' the DDT list is refreshed.
-            If MsgBox("ATTENZIONE!!!" + vbCrLf + "Eliminare il DDT ID_Riga " & Me.DataGridView13.Item(0, Me.DataGridView13.CurrentRow.Index).Value & "?", MsgBoxStyle.YesNo) = vbYes Then
-                DataGridView13.Rows.RemoveAt(Me.DataGridView13.CurrentRow.Index)
+            If MsgBox("ATTENZIONE!!!" + vbCrLf + "Eliminare il DDT ID_Riga " & Me.DataGridView13.Item(0, e.RowIndex).Value & "?", MsgBoxStyle.YesNo) = vbYes Then
+                DataGridView13.Rows.RemoveAt(e.RowIndex)
                 ' The DDT list is rebuilt so that the removed number can no longer be chosen for a
                 ' carrier.
                 AssegnaNumeroDDT()
