@@ -354,17 +354,17 @@ Partial Public Class zFatturePA
 
 
     Private Sub DataGridView21_CellMouseDown(sender As Object, e As DataGridViewCellMouseEventArgs) Handles DataGridView21.CellMouseDown
-        If e.Button = Windows.Forms.MouseButtons.Right AndAlso DataGridView21.CurrentRow IsNot Nothing Then
-            If MsgBox("ATTENZIONE!!!" & Chr(13) & Chr(10) & "Eliminare Dati Pagamento ID_Riga " & DataGridView21.Item(0, DataGridView21.CurrentRow.Index).Value & "?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
-                DataGridView21.Rows.RemoveAt(DataGridView21.CurrentRow.Index)
+        If e.Button = Windows.Forms.MouseButtons.Right AndAlso e.RowIndex >= 0 Then
+            If MsgBox("ATTENZIONE!!!" & Chr(13) & Chr(10) & "Eliminare Dati Pagamento ID_Riga " & DataGridView21.Item(0, e.RowIndex).Value & "?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
+                DataGridView21.Rows.RemoveAt(e.RowIndex)
             End If
         End If
     End Sub
 
     Private Sub DataGridView22_CellMouseDown(sender As Object, e As DataGridViewCellMouseEventArgs) Handles DataGridView22.CellMouseDown
-        If e.Button = Windows.Forms.MouseButtons.Right AndAlso DataGridView22.CurrentRow IsNot Nothing Then
-            If MsgBox("ATTENZIONE!!!" & Chr(13) & Chr(10) & "Eliminare Allegato ID_Riga " & DataGridView22.Item(0, DataGridView22.CurrentRow.Index).Value & "?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
-                DataGridView22.Rows.RemoveAt(DataGridView22.CurrentRow.Index)
+        If e.Button = Windows.Forms.MouseButtons.Right AndAlso e.RowIndex >= 0 Then
+            If MsgBox("ATTENZIONE!!!" & Chr(13) & Chr(10) & "Eliminare Allegato ID_Riga " & DataGridView22.Item(0, e.RowIndex).Value & "?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
+                DataGridView22.Rows.RemoveAt(e.RowIndex)
             End If
         End If
     End Sub
