@@ -54,14 +54,12 @@ Partial Public Class zFatturePA
     End Sub
 
     Private Sub DataGridView16_CellMouseDown(sender As Object, e As DataGridViewCellMouseEventArgs) Handles DataGridView16.CellMouseDown
-        If e.Button = MouseButtons.Right AndAlso DataGridView16.CurrentRow IsNot Nothing Then
+        If e.Button = MouseButtons.Right AndAlso e.RowIndex >= 0 Then
             If MsgBox("ATTENZIONE!!!" & vbNewLine &
-                      "Eliminare lo Sconto/Maggiorazione del dettaglio di linea ID_Riga " & DataGridView16.Item(0, DataGridView16.CurrentRow.Index).Value & "?",
+                      "Eliminare lo Sconto/Maggiorazione del dettaglio di linea ID_Riga " & DataGridView16.Item(0, e.RowIndex).Value & "?",
                        MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
-                ' This removes CurrentRow, not the row under the pointer (e.RowIndex). The row
-                ' that is deleted is the one named in the prompt, which may differ from the cell
-                ' right-clicked.
-                DataGridView16.Rows.RemoveAt(DataGridView16.CurrentRow.Index)
+                ' This removes the row under the pointer (e.RowIndex), the one named in the prompt.
+                DataGridView16.Rows.RemoveAt(e.RowIndex)
 
             End If
         End If
@@ -369,11 +367,11 @@ Partial Public Class zFatturePA
     End Sub
 
     Private Sub DataGridView18_CellMouseDown(sender As Object, e As DataGridViewCellMouseEventArgs) Handles DataGridView18.CellMouseDown
-        If e.Button = MouseButtons.Right AndAlso DataGridView18.CurrentRow IsNot Nothing Then
+        If e.Button = MouseButtons.Right AndAlso e.RowIndex >= 0 Then
             If MsgBox("ATTENZIONE!!!" & vbNewLine &
-                      "Eliminare Altri Dati Gentionali ID_Riga " & DataGridView18.Item(0, DataGridView18.CurrentRow.Index).Value & "?",
+                      "Eliminare Altri Dati Gentionali ID_Riga " & DataGridView18.Item(0, e.RowIndex).Value & "?",
                        MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
-                DataGridView18.Rows.RemoveAt(DataGridView18.CurrentRow.Index)
+                DataGridView18.Rows.RemoveAt(e.RowIndex)
 
             End If
         End If
@@ -471,55 +469,55 @@ Partial Public Class zFatturePA
     End Sub
 
     Private Sub DataGridView7_CellMouseDown(sender As Object, e As DataGridViewCellMouseEventArgs) Handles DataGridView7.CellMouseDown
-        If e.Button = MouseButtons.Right AndAlso DataGridView7.CurrentRow IsNot Nothing Then
+        If e.Button = MouseButtons.Right AndAlso e.RowIndex >= 0 Then
             If MsgBox("ATTENZIONE!!!" & vbNewLine &
-                      "Eliminare Dati Ordine Acquisto ID_Riga " & DataGridView7.Item(0, DataGridView7.CurrentRow.Index).Value & "?",
+                      "Eliminare Dati Ordine Acquisto ID_Riga " & DataGridView7.Item(0, e.RowIndex).Value & "?",
                        MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
-                DataGridView7.Rows.RemoveAt(DataGridView7.CurrentRow.Index)
+                DataGridView7.Rows.RemoveAt(e.RowIndex)
 
             End If
         End If
     End Sub
 
     Private Sub DataGridView8_CellMouseDown(sender As Object, e As DataGridViewCellMouseEventArgs) Handles DataGridView8.CellMouseDown
-        If e.Button = MouseButtons.Right AndAlso DataGridView8.CurrentRow IsNot Nothing Then
+        If e.Button = MouseButtons.Right AndAlso e.RowIndex >= 0 Then
             If MsgBox("ATTENZIONE!!!" & vbNewLine &
-                      "Eliminare Dati Contratto ID_Riga " & DataGridView8.Item(0, DataGridView8.CurrentRow.Index).Value & "?",
+                      "Eliminare Dati Contratto ID_Riga " & DataGridView8.Item(0, e.RowIndex).Value & "?",
                        MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
-                DataGridView8.Rows.RemoveAt(DataGridView8.CurrentRow.Index)
+                DataGridView8.Rows.RemoveAt(e.RowIndex)
 
             End If
         End If
     End Sub
 
     Private Sub DataGridView9_CellMouseDown(sender As Object, e As DataGridViewCellMouseEventArgs) Handles DataGridView9.CellMouseDown
-        If e.Button = MouseButtons.Right AndAlso DataGridView9.CurrentRow IsNot Nothing Then
+        If e.Button = MouseButtons.Right AndAlso e.RowIndex >= 0 Then
             If MsgBox("ATTENZIONE!!!" & vbNewLine &
-                      "Eliminare Dati Convenzione ID_Riga " & DataGridView9.Item(0, DataGridView9.CurrentRow.Index).Value & "?",
+                      "Eliminare Dati Convenzione ID_Riga " & DataGridView9.Item(0, e.RowIndex).Value & "?",
                        MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
-                DataGridView9.Rows.RemoveAt(DataGridView9.CurrentRow.Index)
+                DataGridView9.Rows.RemoveAt(e.RowIndex)
 
             End If
         End If
     End Sub
 
     Private Sub DataGridView10_CellMouseDown(sender As Object, e As DataGridViewCellMouseEventArgs) Handles DataGridView10.CellMouseDown
-        If e.Button = MouseButtons.Right AndAlso DataGridView10.CurrentRow IsNot Nothing Then
+        If e.Button = MouseButtons.Right AndAlso e.RowIndex >= 0 Then
             If MsgBox("ATTENZIONE!!!" & vbNewLine &
-                      "Eliminare Dati Ricezione ID_Riga " & DataGridView10.Item(0, DataGridView10.CurrentRow.Index).Value & "?",
+                      "Eliminare Dati Ricezione ID_Riga " & DataGridView10.Item(0, e.RowIndex).Value & "?",
                        MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
-                DataGridView10.Rows.RemoveAt(DataGridView10.CurrentRow.Index)
+                DataGridView10.Rows.RemoveAt(e.RowIndex)
 
             End If
         End If
     End Sub
 
     Private Sub DataGridView11_CellMouseDown(sender As Object, e As DataGridViewCellMouseEventArgs) Handles DataGridView11.CellMouseDown
-        If e.Button = MouseButtons.Right AndAlso DataGridView11.CurrentRow IsNot Nothing Then
+        If e.Button = MouseButtons.Right AndAlso e.RowIndex >= 0 Then
             If MsgBox("ATTENZIONE!!!" & vbNewLine &
-                      "Eliminare Dati Fatture Collegate ID_Riga " & DataGridView11.Item(0, DataGridView11.CurrentRow.Index).Value & "?",
+                      "Eliminare Dati Fatture Collegate ID_Riga " & DataGridView11.Item(0, e.RowIndex).Value & "?",
                        MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
-                DataGridView11.Rows.RemoveAt(DataGridView11.CurrentRow.Index)
+                DataGridView11.Rows.RemoveAt(e.RowIndex)
 
             End If
         End If
