@@ -98,10 +98,10 @@ Partial Public Class FatturePA
 
     End Sub
     Private Sub DataGridView1_CellMouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellMouseEventArgs) Handles DataGridView1.CellMouseDown
-        If e.Button = Windows.Forms.MouseButtons.Right AndAlso DataGridView1.CurrentRow IsNot Nothing Then
+        If e.Button = Windows.Forms.MouseButtons.Right AndAlso e.RowIndex >= 0 Then
             If MsgBox("ATTENZIONE!!!" & vbCrLf & _
-            "Eliminare i Dati generali della fattura ID=" & DataGridView1.Item(1, DataGridView1.CurrentRow.Index).Value & "?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
-                DataGridView1.Rows.RemoveAt(DataGridView1.CurrentRow.Index)
+            "Eliminare i Dati generali della fattura ID=" & DataGridView1.Item(1, e.RowIndex).Value & "?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
+                DataGridView1.Rows.RemoveAt(e.RowIndex)
             End If
         End If
     End Sub
@@ -191,10 +191,10 @@ Partial Public Class FatturePA
 
     End Sub
     Private Sub DataGridView6_CellMouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellMouseEventArgs) Handles DataGridView6.CellMouseDown
-        If e.Button = Windows.Forms.MouseButtons.Right AndAlso DataGridView6.CurrentRow IsNot Nothing Then
+        If e.Button = Windows.Forms.MouseButtons.Right AndAlso e.RowIndex >= 0 Then
             If MsgBox("ATTENZIONE!!!" & vbCrLf & _
-            "Eliminare lo Sconto/Maggiorazione dei Dati Generali ID_Riga " & DataGridView6.Item(0, DataGridView6.CurrentRow.Index).Value & "?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
-                DataGridView6.Rows.RemoveAt(DataGridView6.CurrentRow.Index)
+            "Eliminare lo Sconto/Maggiorazione dei Dati Generali ID_Riga " & DataGridView6.Item(0, e.RowIndex).Value & "?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
+                DataGridView6.Rows.RemoveAt(e.RowIndex)
             End If
         End If
     End Sub
@@ -251,10 +251,10 @@ Partial Public Class FatturePA
 
     End Sub
     Private Sub DataGridView5_CellMouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellMouseEventArgs) Handles DataGridView5.CellMouseDown
-        If e.Button = Windows.Forms.MouseButtons.Right AndAlso DataGridView5.CurrentRow IsNot Nothing Then
+        If e.Button = Windows.Forms.MouseButtons.Right AndAlso e.RowIndex >= 0 Then
             If MsgBox("ATTENZIONE!!!" & vbCrLf & _
-            "Eliminare la Cassa Previdenziale ID_Riga " & DataGridView5.Item(0, DataGridView5.CurrentRow.Index).Value & "?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
-                DataGridView5.Rows.RemoveAt(DataGridView5.CurrentRow.Index)
+            "Eliminare la Cassa Previdenziale ID_Riga " & DataGridView5.Item(0, e.RowIndex).Value & "?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
+                DataGridView5.Rows.RemoveAt(e.RowIndex)
             End If
         End If
     End Sub
@@ -441,10 +441,10 @@ Partial Public Class FatturePA
 
     End Sub
     Private Sub DataGridView2_CellMouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellMouseEventArgs) Handles DataGridView2.CellMouseDown
-        If e.Button = Windows.Forms.MouseButtons.Right AndAlso DataGridView2.CurrentRow IsNot Nothing Then
+        If e.Button = Windows.Forms.MouseButtons.Right AndAlso e.RowIndex >= 0 Then
             If MsgBox("ATTENZIONE!!!" & vbCrLf & _
-            "Eliminare i Dettagli Linea ID_Riga " & DataGridView2.Item(0, DataGridView2.CurrentRow.Index).Value & "?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
-                DataGridView2.Rows.RemoveAt(DataGridView2.CurrentRow.Index)
+            "Eliminare i Dettagli Linea ID_Riga " & DataGridView2.Item(0, e.RowIndex).Value & "?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
+                DataGridView2.Rows.RemoveAt(e.RowIndex)
                 ' After a deletion the numbering is recomputed, so the next proposed number
                 ' follows the remaining row count.
                 AssegnaNumeroDettaglioLinea()
@@ -541,10 +541,10 @@ Partial Public Class FatturePA
         MsgBox("Dati Inseriti.", MsgBoxStyle.Information)
     End Sub
     Private Sub DataGridView3_CellMouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellMouseEventArgs) Handles DataGridView3.CellMouseDown
-        If e.Button = Windows.Forms.MouseButtons.Right AndAlso DataGridView3.CurrentRow IsNot Nothing Then
+        If e.Button = Windows.Forms.MouseButtons.Right AndAlso e.RowIndex >= 0 Then
             If MsgBox("ATTENZIONE!!!" & vbCrLf & _
-            "Eliminare il Codice Articolo ID_Riga " & DataGridView3.Item(0, DataGridView3.CurrentRow.Index).Value & "?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
-                DataGridView3.Rows.RemoveAt(DataGridView3.CurrentRow.Index)
+            "Eliminare il Codice Articolo ID_Riga " & DataGridView3.Item(0, e.RowIndex).Value & "?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
+                DataGridView3.Rows.RemoveAt(e.RowIndex)
             End If
         End If
     End Sub
