@@ -437,9 +437,9 @@ Partial Public Class FatturePA
 
     Private Sub DataGridView21_CellMouseDown(ByVal sender As Object, ByVal e As DataGridViewCellMouseEventArgs) Handles DataGridView21.CellMouseDown
 
-        If e.Button = Windows.Forms.MouseButtons.Right AndAlso DataGridView21.CurrentRow IsNot Nothing Then
-            If MsgBox("ATTENZIONE!!!" & vbNewLine & "Eliminare Dati Pagamento ID_Riga " & DataGridView21.Item(0, DataGridView21.CurrentRow.Index).Value & "?", vbYesNo) = vbYes Then
-                DataGridView21.Rows.RemoveAt(DataGridView21.CurrentRow.Index)
+        If e.Button = Windows.Forms.MouseButtons.Right AndAlso e.RowIndex >= 0 Then
+            If MsgBox("ATTENZIONE!!!" & vbNewLine & "Eliminare Dati Pagamento ID_Riga " & DataGridView21.Item(0, e.RowIndex).Value & "?", vbYesNo) = vbYes Then
+                DataGridView21.Rows.RemoveAt(e.RowIndex)
             End If
         End If
 
@@ -447,9 +447,9 @@ Partial Public Class FatturePA
 
     Private Sub DataGridView22_CellMouseDown(ByVal sender As Object, ByVal e As DataGridViewCellMouseEventArgs) Handles DataGridView22.CellMouseDown
 
-        If e.Button = Windows.Forms.MouseButtons.Right AndAlso DataGridView22.CurrentRow IsNot Nothing Then
-            If MsgBox("ATTENZIONE!!!" & vbNewLine & "Eliminare Allegato ID_Riga " & DataGridView22.Item(0, DataGridView22.CurrentRow.Index).Value & "?", vbYesNo) = vbYes Then
-                DataGridView22.Rows.RemoveAt(DataGridView22.CurrentRow.Index)
+        If e.Button = Windows.Forms.MouseButtons.Right AndAlso e.RowIndex >= 0 Then
+            If MsgBox("ATTENZIONE!!!" & vbNewLine & "Eliminare Allegato ID_Riga " & DataGridView22.Item(0, e.RowIndex).Value & "?", vbYesNo) = vbYes Then
+                DataGridView22.Rows.RemoveAt(e.RowIndex)
             End If
         End If
 
