@@ -592,12 +592,12 @@ Partial Public Class FatturePA
     ''' the DDT grid.
     ''' </summary>
     Private Sub DataGridRiferimenti_CellMouseDown(sender As Object, e As DataGridViewCellMouseEventArgs) Handles DataGridView8.CellMouseDown, DataGridView9.CellMouseDown, DataGridView10.CellMouseDown, DataGridView11.CellMouseDown, DataGridView12.CellMouseDown, DataGridView13.CellMouseDown, DataGridView19.CellMouseDown
-        If e.Button <> MouseButtons.Right Then Exit Sub
+        If e.Button <> MouseButtons.Right OrElse e.RowIndex < 0 Then Exit Sub
         Dim griglia As DataGridView = sender
         Dim dati As New Dictionary(Of Object, String) From {{DataGridView8, "Dati Contratto"}, {DataGridView9, "Dati Convenzione"}, {DataGridView10, "Dati Ricezione"},
             {DataGridView11, "Dati Fatture Collegate"}, {DataGridView12, "Dati SAL"}, {DataGridView13, "il DDT"}, {DataGridView19, "Dati Veicoli"}}
-        If MsgBox("ATTENZIONE!!!" & vbCrLf & "Eliminare " & dati(griglia) & " ID_Riga " & griglia.Item(0, griglia.CurrentRow.Index).Value & "?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
-            griglia.Rows.RemoveAt(griglia.CurrentRow.Index)
+        If MsgBox("ATTENZIONE!!!" & vbCrLf & "Eliminare " & dati(griglia) & " ID_Riga " & griglia.Item(0, e.RowIndex).Value & "?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
+            griglia.Rows.RemoveAt(e.RowIndex)
             If griglia Is DataGridView13 Then AssegnaNumeroDDT()
         End If
     End Sub
