@@ -544,7 +544,7 @@ Partial Public Class zFatturePA
 
                         TestoDaVisualizzare &= Prx3 & Prx3 & "<Anagrafica>" & vbCrLf
                         If DataGridView14.Item(6, A).Value <> "" Then
-                            TestoDaVisualizzare &= Prx3 & Prx3 & "<Denominazione>" & DataGridView14.Item(6, A).Value & "</Denominazione>" & vbCrLf
+                            TestoDaVisualizzare &= Prx3 & Prx3 & "<Denominazione>" & System.Security.SecurityElement.Escape(DataGridView14.Item(6, A).Value) & "</Denominazione>" & vbCrLf
                         Else
                             TestoDaVisualizzare &= Prx3 & Prx3 & "<Nome>" & DataGridView14.Item(7, A).Value & "</Nome>" & vbCrLf
                             TestoDaVisualizzare &= Prx3 & Prx3 & "<Cognome>" & DataGridView14.Item(8, A).Value & "</Cognome>" & vbCrLf
@@ -571,7 +571,7 @@ Partial Public Class zFatturePA
                             TestoDaVisualizzare &= Prx3 & Prx2 & "<NumeroColli>" & DataGridView14.Item(14, A).Value & "</NumeroColli>" & vbCrLf
                         End If
                         If DataGridView14.Item(15, A).Value <> "" Then
-                            TestoDaVisualizzare &= Prx3 & Prx2 & "<Descrizione>" & DataGridView14.Item(15, A).Value & "</Descrizione>" & vbCrLf
+                            TestoDaVisualizzare &= Prx3 & Prx2 & "<Descrizione>" & System.Security.SecurityElement.Escape(DataGridView14.Item(15, A).Value) & "</Descrizione>" & vbCrLf
                         End If
 
                         If DataGridView14.Item(16, A).Value <> "" Then
