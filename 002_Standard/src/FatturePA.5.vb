@@ -665,7 +665,7 @@ Partial Public Class FatturePA
                         End If
                         CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & Identato & Identato & "<Anagrafica>" & vbNewLine
                         If DataGridView14.Item(6, i).Value <> "" Then
-                            CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & Identato & Identato & "<Denominazione>" & DataGridView14.Item(6, i).Value & "</Denominazione>" & vbNewLine
+                            CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & Identato & Identato & "<Denominazione>" & System.Security.SecurityElement.Escape(DataGridView14.Item(6, i).Value) & "</Denominazione>" & vbNewLine
                         Else
                             CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & Identato & Identato & "<Nome>" & DataGridView14.Item(7, i).Value & "</Nome>" & vbNewLine
                             CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & Identato & Identato & "<Cognome>" & DataGridView14.Item(8, i).Value & "</Cognome>" & vbNewLine
@@ -693,7 +693,7 @@ Partial Public Class FatturePA
                             CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & Identato & "<NumeroColli>" & DataGridView14.Item(14, i).Value & "</NumeroColli>" & vbNewLine
                         End If
                         If DataGridView14.Item(15, i).Value <> "" Then
-                            CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & Identato & "<Descrizione>" & DataGridView14.Item(15, i).Value & "</Descrizione>" & vbNewLine
+                            CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & Identato & "<Descrizione>" & System.Security.SecurityElement.Escape(DataGridView14.Item(15, i).Value) & "</Descrizione>" & vbNewLine
                         End If
                         If DataGridView14.Item(16, i).Value <> "" Then
                             CTRGenerale = CTRGenerale & Identato & Identato & Identato & Identato & Identato & "<UnitaMisuraPeso>" & DataGridView14.Item(16, i).Value & "</UnitaMisuraPeso>" & vbNewLine
@@ -1002,8 +1002,8 @@ Partial Public Class FatturePA
                     objCMDAliquote = New OleDbCommand(CStr(cmdFatturaPA), objConnectionFTPA)
                     objReadAliquote = objCMDAliquote.ExecuteReader
 
-                    ' One DatiRiepilogo is written per distinct rate, in the order the database
-                    ' returns them.
+                    ' One DatiRiepilogo is written per distinct non-zero rate and per Natura at rate
+                    ' zero, in the order the database returns them.
                     For ZGENERALE = 0 To NUMEROIVA - 1
                         CTRGenerale = CTRGenerale & Identato & Identato & Identato & "<DatiRiepilogo>" & vbNewLine
                         objReadAliquote.Read()
@@ -1085,6 +1085,7 @@ Partial Public Class FatturePA
                                     Dim objRead1Natura, objReadEsigibilitaNatura As OleDbDataReader
 
                                     objReadNature.Read()
+                                    If GGG > 0 Then CTRGenerale = CTRGenerale & Identato & Identato & Identato & "</DatiRiepilogo>" & vbNewLine & Identato & Identato & Identato & "<DatiRiepilogo>" & vbNewLine
 
                                     ' The nature text is quoted with single quotes doubled, so a
                                     ' value containing an apostrophe stays inside the string
