@@ -79,8 +79,9 @@ Partial Public Class zFatturePA
             LogoNomeFile = ""
             ' The new invoice's ID is looked up by the number, year and series that were just
             ' inserted. Every later row is keyed to that ID, so these three parameters must stay
-            ' identical to the INSERT above. If no row matches, reading the item throws.
-            strsql = "SELECT ID FROM Fatture WHERE Numero=@Numero AND Anno=@Anno AND Numerazione=@Numerazione"
+            ' identical to the INSERT above. If several rows match, the one with the highest ID is
+            ' used. If no row matches, reading the item throws.
+            strsql = "SELECT ID FROM Fatture WHERE Numero=@Numero AND Anno=@Anno AND Numerazione=@Numerazione ORDER BY ID DESC LIMIT 1"
             Dim cmdx As New MySqlCommand(strsql, objConnection)
             cmdx.Parameters.AddWithValue("@Numero", n)
             cmdx.Parameters.AddWithValue("@Anno", AA)
@@ -194,6 +195,7 @@ Partial Public Class zFatturePA
                     ' stores a fraction: "22.00" gives 0.22.
                     PrezzoTotale = CDbl(DataGridView2.Item(12, m0).Value.ToString.Replace("'", "''").Replace(".", ",")) / 100
 
+                    piva = ""
                     For m1 = 0 To DataGridView3.RowCount - 1
                         If DataGridView3.Item(1, m1).Value = DataGridView2.Item(1, m0).Value And DataGridView3.Item(2, m1).Value = DataGridView2.Item(3, m0).Value Then
                             piva = DataGridView3.Item(4, m1).Value.ToString
@@ -302,8 +304,7 @@ Partial Public Class zFatturePA
                 End If
             Next
             Dim NumeroOperazione As String
-            ' Column 5 is also the source of n, so for n = 12 this yields "1212".
-            NumeroOperazione = n & DataGridView1.Item(5, m).Value
+            NumeroOperazione = CStr(n)
             strsql = "INSERT INTO Table01 (CampoA1,CampoA2) VALUES (@CampoA1,@CampoA2)" ' inserisce la fattura allegata al preventivo
             Dim cmdADD6 = New MySqlCommand(strsql, objConnection)
             cmdADD6.Parameters.AddWithValue("@CampoA1", CStr(ultimafat))
