@@ -65,7 +65,7 @@ Partial Public Class FatturePA
             MittenteLogo = ""
             Dim IDDelleFattura As Integer
             'prendo l'ID fattura che mi servirà dopo per inserire tutte le info nelle altre tabelle 
-            Query = "SELECT ID FROM Fatture WHERE Numero=" & contatore & " AND Anno=" & annod & " AND Numerazione='" & CStr(DataGridView1(6, i).Value & "").Replace("'", "''") & "'"
+            Query = "SELECT ID FROM Fatture WHERE Numero=" & contatore & " AND Anno=" & annod & " AND Numerazione='" & CStr(DataGridView1(6, i).Value & "").Replace("'", "''") & "' ORDER BY ID DESC"
             Dim objcmd002 As New OleDbCommand(Query, objConnection)
             Dim imp002 As OleDbDataReader
             imp002 = objcmd002.ExecuteReader
@@ -160,6 +160,7 @@ Partial Public Class FatturePA
                     totaledovutoconivapertwee3 = DataGridView2(12, xy).Value.ToString.Replace("'", "''").Replace(".", ",") / 100
                     'ORA PER IL SOTTOCODICE FACCIO UNA RICERCA SU CUSTOVIEW CHE MI RICAVA LO STOCCODICE
                     Dim s100 As Integer
+                    prez1 = ""
 
                     ' The code comes from the first DataGridView3 row whose columns 1 and 2 equal
                     ' columns 1 and 3 of the line.
@@ -263,8 +264,7 @@ Partial Public Class FatturePA
             Next
             'ASSOCIO NEL DB IL NUEMERODI FATTURA AL CODICE SDI DELLA STESSA
             Dim numeroconsufisso As String
-            ' Column 5 is the same value that contatore was read from, so invoice 12 gives "1212".
-            numeroconsufisso = contatore & DataGridView1(5, i).Value
+            numeroconsufisso = CStr(contatore)
             Query = "INSERT INTO Table01 (CampoA1,CampoA2) VALUES ('" & IDDelleFattura & "','" & numeroconsufisso & "')"
             Dim objCmd00539299573 As New OleDbCommand(Query, objConnection)
             Dim objDR86999445 As OleDbDataAdapter
