@@ -13,8 +13,8 @@ Partial Public Class zFatturePA
     ''' <summary>
     ''' Saves every document listed in DataGridView1 as an electronic invoice. The caller must have
     ''' objConnection set up and the grids loaded, with the source document ID in column 1 of each
-    ''' grid. This method opens no transaction. Rows are committed one insert at a time, so a
-    ''' failure part way leaves the rows already written in the database.
+    ''' grid. All rows are written in one transaction, so a failure part way leaves none of
+    ''' them in the database.
     ''' </summary>
     Private Sub SalvaFtPA()
 
@@ -23,6 +23,8 @@ Partial Public Class zFatturePA
         If objConnection.State = ConnectionState.Closed Then
             objConnection.Open()
         End If
+        Dim Transazione As MySql.Data.MySqlClient.MySqlTransaction = objConnection.BeginTransaction()
+        Try
 
         Dim FatturaID As Integer = 0
         Dim query2 As Object
@@ -91,12 +93,11 @@ Partial Public Class zFatturePA
 
             Dim query91 As Object
             Dim cmd91 As MySql.Data.MySqlClient.MySqlCommand
-            ' ID is not returned by the insert above. It is read back as the highest ID in
-            ' FattureElettroniche, and every header and detail row written below for this document
+            ' ID is not returned by the insert above. It is read back as the last ID this
+            ' connection inserted, and every header and detail row written below for this document
             ' is keyed by it. The insert and this read must stay next to each other on the same
-            ' connection, with no other insert into FattureElettroniche between them. Otherwise
-            ' the child rows attach to a different record.
-            query91 = "SELECT max(ID) FROM FattureElettroniche"
+            ' connection, with no other insert between them.
+            query91 = "SELECT LAST_INSERT_ID()"
             cmd91 = New MySql.Data.MySqlClient.MySqlCommand(query91, objConnection)
             Dim reader91 As MySql.Data.MySqlClient.MySqlDataReader
             reader91 = cmd91.ExecuteReader()
@@ -979,13 +980,15 @@ Partial Public Class zFatturePA
             Next p
 
         Next i
+        Transazione.Commit()
 
-        ' This close only runs when every insert succeeded. An exception from any insert or
-        ' conversion above leaves this point unreached and the connection in whatever state it
-        ' was.
+        ' The connection is closed whether or not every insert succeeded; closing it rolls back
+        ' a transaction that was not committed.
+        Finally
         If objConnection.State = ConnectionState.Open Then
             objConnection.Close()
         End If
+        End Try
 
 
     End Sub
