@@ -71,6 +71,9 @@ Partial Public Class zInsDDT
 
         Exit Sub
 errhandler:
+        If objConnection.State <> ConnectionState.Closed Then
+            objConnection.Close()
+        End If
         MsgBox("Unexpected error" + Err.Number.ToString + " in Form " + Me.Name.ToString + vbCrLf + "Contattare il Fornitori del Software per segnalare l'errore.")
         ' The time in the log line has no zero padding, so 9:07 is written as 9:7.
         System.IO.File.AppendAllText(Application.StartupPath + "\Error.log", Date.Now.Day.ToString() & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
@@ -112,6 +115,9 @@ errhandler:
 
         Exit Sub
 errhandler:
+        If objConnection.State <> ConnectionState.Closed Then
+            objConnection.Close()
+        End If
         MsgBox("Unexpected error" + Err.Number.ToString + " in Form " + Me.Name.ToString + vbCrLf + "Contattare il Fornitori del Software per segnalare l'errore.")
         System.IO.File.AppendAllText(Application.StartupPath + "\Error.log", Date.Now.Day.ToString() & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
     End Sub
