@@ -6,12 +6,15 @@ Imports System.IO
 Partial Public Class zInsDDT
     Inherits System.Windows.Forms.Form
 
+    Private emissioneRiuscita As Boolean
+
     ''' <summary>
     ''' Saves the note in this order: the DDT row, the company header, the customer, one
     ''' ContenutoDDT row per grid line, the Table02 row and finally the Operazioni log entry.
     ''' </summary>
     Private Sub emettifattura()
         On Error GoTo errore
+        emissioneRiuscita = False
 
         Dim giorno As Integer
         Dim nI As Double
@@ -421,6 +424,7 @@ Partial Public Class zInsDDT
 
         ' Immediata is reset so the next call starts from the customer-list case.
         Immediata = 0
+        emissioneRiuscita = True
 
         Exit Sub
 
@@ -492,6 +496,7 @@ errore:
         ' also required.
         If DataGridView1.RowCount > 0 And (TextBox20.Text <> "" Or TextBox19.Text <> "" And TextBox21.Text <> "") And ComboBox4.Text <> "" Then
             emettifattura()
+            If Not emissioneRiuscita Then Exit Sub
             MsgBox("DDT emesso")
             richiedistampa()
 
