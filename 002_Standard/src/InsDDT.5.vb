@@ -7,6 +7,8 @@ Partial Public Class InsDDT
     Friend WithEvents PrintDialog1 As System.Windows.Forms.PrintDialog
     Friend WithEvents ComboBox5 As System.Windows.Forms.ComboBox
 
+    Private emissioneRiuscita As Boolean
+
     ''' <summary>
     ''' Appends one line built from the input fields. Columns: 1 quantity, 4 unit price, 5 quantity
     ''' times price, 6 VAT rate, 7 discount, 8 line total with VAT.
@@ -361,6 +363,7 @@ ErrorHandler:
     Private Sub Button6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button6.Click
         'creazione DDT
         emettifattura()
+        If Not emissioneRiuscita Then Exit Sub
         MsgBox("DDT emesso")
         ' Printing is requested before cancellatutto, so the lines are still on the form at that
         ' point.
@@ -434,6 +437,7 @@ ErrorHandler:
     ''' </summary>
     Private Sub emettifattura()
         On Error GoTo ErrorHandler
+        emissioneRiuscita = False
 
         Dim cmd As OleDbCommand
         Dim rs As OleDbDataReader
@@ -547,6 +551,7 @@ ErrorHandler:
         If objConnection.State = ConnectionState.Open Then
             objConnection.Close()
         End If
+        emissioneRiuscita = True
         Exit Sub
 
 ErrorHandler:
