@@ -11,8 +11,8 @@ Partial Public Class zInsDDT
     ''' <summary>
     ''' Appends one line to the note from the input fields. Column map: 0 ComboBox2, 1 quantity, 2
     ''' description, 3 TextBox11, 4 unit price, 5 quantity times price, 6 VAT rate (0 when exempt),
-    ''' 7 deposit, 8 line total. After the row is added, any error jumps to the handler, so a
-    ''' half-filled row stays in the grid and the inputs are not cleared.
+    ''' 7 deposit, 8 line total. After the row is added, any error jumps to the handler, which
+    ''' removes that row again and leaves the inputs as they are.
     ''' </summary>
     Private Sub inserisciriga()
         On Error GoTo errorHandlerQ
@@ -24,9 +24,11 @@ Partial Public Class zInsDDT
         Dim prezzocappuccio_riga As Double
         Dim quantita_riga As Double
         Dim aliquota As String
+        Dim rigaAggiunta As Boolean
 
         ' finestra TOP
         DataGridView1.Rows.Add(1)
+        rigaAggiunta = True
 
         ' Valuta punto o virgola
         Dim parola1 As String
@@ -120,6 +122,10 @@ errorHandlerQ:
         If Err.Number <> 0 Then
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitori del Software per segnalare l'errore.")
             File.AppendAllText(Application.StartupPath & "\Error.log", (Date.Now.Day.ToString) & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " " & "Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - " & "Error Number: " & Err.Number & " " & "Line:" & Err.Erl & " " & "in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbNewLine)
+            If rigaAggiunta Then
+                DataGridView1.Rows.RemoveAt(DataGridView1.RowCount - 1)
+                controlloartiva()
+            End If
         End If
     End Sub
 
