@@ -97,7 +97,7 @@ Partial Public Class zInsFattura
     DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(9).Value = sconto
     DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(6).Value = zSchedaCliente.ComboBox9.Text
     ' ComboBox3 always shows the VAT rate of the most recently added line.
-    ComboBox3.Text = SchedaCliente.ComboBox9.Text
+    ComboBox3.Text = zSchedaCliente.ComboBox9.Text
     ' The discount is stored as text with a comma decimal separator and is turned into a number
     ' under the current culture when the total is computed.
     DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value = "0,00"
@@ -141,11 +141,11 @@ ErrorHandler:
     DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(0).Value = "n°"
     DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(1).Value = zSchedaCliente.TextBox81.Text
     DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(2).Value = ""
-    DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(3).Value = "Lente a Contatto " & SchedaCliente.TextBox72.Text & " - " & SchedaCliente.TextBox71.Text
+    DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(3).Value = "Lente a Contatto " & zSchedaCliente.TextBox72.Text & " - " & zSchedaCliente.TextBox71.Text
     DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(4).Value = scontoR1
     DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(9).Value = sconto
     DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(6).Value = zSchedaCliente.ComboBox10.Text
-    ComboBox3.Text = SchedaCliente.ComboBox10.Text
+    ComboBox3.Text = zSchedaCliente.ComboBox10.Text
     DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value = "0,00"
     DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(5).Value = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(1).Value * DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(4).Value
     DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(8).Value = Math.Round(((DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(4).Value + (DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(4).Value * (DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(6).Value / 100))) - (DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value)), 2, MidpointRounding.AwayFromZero) * DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(1).Value
@@ -178,11 +178,11 @@ ErrorHandler:
     DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(0).Value = "n°"
     DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(1).Value = zSchedaCliente.TextBox82.Text
     DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(2).Value = ""
-    DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(3).Value = "Lente a Contatto " & SchedaCliente.TextBox61.Text & " - " & SchedaCliente.TextBox60.Text
+    DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(3).Value = "Lente a Contatto " & zSchedaCliente.TextBox61.Text & " - " & zSchedaCliente.TextBox60.Text
     DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(4).Value = scontoR1
     DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(9).Value = sconto
     DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(6).Value = zSchedaCliente.ComboBox11.Text
-    ComboBox3.Text = SchedaCliente.ComboBox11.Text
+    ComboBox3.Text = zSchedaCliente.ComboBox11.Text
     DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value = "0,00"
     DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(5).Value = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(1).Value * DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(4).Value
     DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(8).Value = Math.Round(((DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(4).Value + (DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(4).Value * (DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(6).Value / 100))) - (DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value)), 2, MidpointRounding.AwayFromZero) * DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(1).Value
@@ -217,7 +217,7 @@ ErrorHandler:
     DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(0).Value = "n°"
     DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(1).Value = zSchedaCliente.TextBox83.Text
     DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(2).Value = ""
-    DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(3).Value = "Soluzione Per lenti a contatto " & SchedaCliente.TextBox74.Text & " Tipo " & SchedaCliente.TextBox75.Text
+    DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(3).Value = "Soluzione Per lenti a contatto " & zSchedaCliente.TextBox74.Text & " Tipo " & zSchedaCliente.TextBox75.Text
     DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(4).Value = scontoR1
     DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(9).Value = sconto
     DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(6).Value = "4"
