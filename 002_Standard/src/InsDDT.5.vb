@@ -7,8 +7,6 @@ Partial Public Class InsDDT
     Friend WithEvents PrintDialog1 As System.Windows.Forms.PrintDialog
     Friend WithEvents ComboBox5 As System.Windows.Forms.ComboBox
 
-    Private emissioneRiuscita As Boolean
-
     ''' <summary>
     ''' Appends one line built from the input fields. Columns: 1 quantity, 4 unit price, 5 quantity
     ''' times price, 6 VAT rate, 7 discount, 8 line total with VAT.
@@ -362,8 +360,7 @@ ErrorHandler:
 
     Private Sub Button6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button6.Click
         'creazione DDT
-        emettifattura()
-        If Not emissioneRiuscita Then Exit Sub
+        If Not emettifattura() Then Exit Sub
         MsgBox("DDT emesso")
         ' Printing is requested before cancellatutto, so the lines are still on the form at that
         ' point.
@@ -434,10 +431,10 @@ ErrorHandler:
     ''' <summary>
     ''' Saves the note as zInsDDT saves it on the server: the DDT row, the shop header, the supplier,
     ''' one ContenutoDDT row per grid line, the transport data in Table02 and the Operazioni entry.
+    ''' True once all is saved; False after an error, which has been shown and logged.
     ''' </summary>
-    Private Sub emettifattura()
+    Private Function emettifattura() As Boolean
         On Error GoTo ErrorHandler
-        emissioneRiuscita = False
 
         Dim cmd As OleDbCommand
         Dim rs As OleDbDataReader
@@ -551,13 +548,13 @@ ErrorHandler:
         If objConnection.State = ConnectionState.Open Then
             objConnection.Close()
         End If
-        emissioneRiuscita = True
-        Exit Sub
+        emettifattura = True
+        Exit Function
 
 ErrorHandler:
         MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & (Me.Name.ToString) & vbCrLf & "Contattare il Fornitori del Software per segnalare l'errore.")
         System.IO.File.AppendAllText(Application.StartupPath & "\Error.log", DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & (Me.Name.ToString) & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
-    End Sub
+    End Function
 
     Private Sub richiedistampa()
         Dim test As MsgBoxResult = MsgBox("Si desidera stampare 2 copie del DDT appena emesso?", MsgBoxStyle.YesNo)

@@ -362,8 +362,7 @@ exitsub:
     End Sub
 
     Private Sub Button6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button6.Click
-        Call emettifattura()
-        If Not emissioneRiuscita Then Exit Sub
+        If Not emettifattura() Then Exit Sub
         MsgBox("DDT emesso")
         Call richiedistampa()
         ' cancellatutto runs after richiedistampa, so the grid and customer fields are still

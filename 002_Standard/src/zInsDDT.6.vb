@@ -6,15 +6,13 @@ Imports System.IO
 Partial Public Class zInsDDT
     Inherits System.Windows.Forms.Form
 
-    Private emissioneRiuscita As Boolean
-
     ''' <summary>
     ''' Saves the note in this order: the DDT row, the company header, the customer, one
     ''' ContenutoDDT row per grid line, the Table02 row and finally the Operazioni log entry.
+    ''' True once all is saved; False after an error, which has been shown and logged.
     ''' </summary>
-    Private Sub emettifattura()
+    Private Function emettifattura() As Boolean
         On Error GoTo errore
-        emissioneRiuscita = False
 
         Dim giorno As Integer
         Dim nI As Double
@@ -424,9 +422,9 @@ Partial Public Class zInsDDT
 
         ' Immediata is reset so the next call starts from the customer-list case.
         Immediata = 0
-        emissioneRiuscita = True
+        emettifattura = True
 
-        Exit Sub
+        Exit Function
 
 
 ' Any failure lands here. Rows already inserted stay in the database, because no transaction wraps
@@ -444,7 +442,7 @@ errore:
 
         End If
 
-    End Sub
+    End Function
 
     ''' <summary>
     ''' Only digits, backspace (8) and comma (44) are accepted. Pasted text is not filtered.
@@ -495,8 +493,7 @@ errore:
         ' filled or both surname and first name are filled. A grid row and a payment choice are
         ' also required.
         If DataGridView1.RowCount > 0 And (TextBox20.Text <> "" Or TextBox19.Text <> "" And TextBox21.Text <> "") And ComboBox4.Text <> "" Then
-            emettifattura()
-            If Not emissioneRiuscita Then Exit Sub
+            If Not emettifattura() Then Exit Sub
             MsgBox("DDT emesso")
             richiedistampa()
 
