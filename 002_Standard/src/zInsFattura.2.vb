@@ -107,6 +107,8 @@ Partial Public Class zInsFattura
         End If
         Exit Sub
 Err_Handler:
+        If objReader IsNot Nothing AndAlso Not objReader.IsClosed Then objReader.Close()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
         If Err.Number <> 0 Then
             MsgBox("Unexpected error" + Str(Err.Number) + " in Form " + Me.Name.ToString() + vbNewLine + "Contattare il Fornitore del Software per segnalare l'errore.")
 
@@ -183,6 +185,8 @@ Err_Handler:
         End If
         Exit Sub
 Err_Handler:
+        If objReader IsNot Nothing AndAlso Not objReader.IsClosed Then objReader.Close()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
         If Err.Number <> 0 Then
             MsgBox("Unexpected error" + Str(Err.Number) + " in Form " + Me.Name.ToString() + vbNewLine + "Contattare il Fornitore del Software per segnalare l'errore.")
 
