@@ -19,7 +19,6 @@ Partial Public Class zInsFattura
         Dim Sql1 As String
         Dim Sql4 As String
         Dim Sql5 As String
-        Dim Rs As MySqlDataReader
         Dim FatturaCorrente As Integer
         Dim NumeroFattura As Integer
         Dim Var As String
@@ -52,7 +51,7 @@ Partial Public Class zInsFattura
             End If
         Next I
         'INSERISCO ANCHE SE E' UN UPDATE PER GESTIRE IL CASO PARTICOLARE DI ORIGINE FALSA DA AGENTE O MONTATORE DA UPDATE
-        Sql1 = "INSERT INTO Fatture (Numero,Giorno,Mese,Anno,Pagamento,ST,SIN,SIM,ARTIVA,Numerazione,Circuito,Operazione,"
+        Sql1 = "INSERT INTO Fatture (Numero,Giorno,Mese,Anno,Pagamento,ST,SIN,SIM,ARTIVA,Numerazione,Circuito,Operazione"
         Sql1 = Sql1 & NomiCampinv
         Sql1 = Sql1 & ",iva1,iva2,iva3,iva4) VALUES (@Numero,@Giorno,@Mese,@Anno,@Pagamento,@ST,@SIN,@SIM,@ARTIVA,@Numerazione,@Circuito,'INS'" & ValoriCampinv & ",@iva1,@iva2,@iva3,@iva4)"
         Dim sqlCmd As New MySqlCommand(Sql1, MyConnection1)
@@ -151,17 +150,9 @@ Partial Public Class zInsFattura
         Next i
 
 
-        ' This takes the highest ID in the circuit, not FatturaCorrente. That value is what
-        ' Table01, Table03 and the ARTIVA update below use as the invoice reference.
-        Sql5 = "SELECT max(ID) FROM Fatture WHERE Circuito=@Circuito"
-
-        Dim cmd4 As New MySqlCommand(Sql5, MyConnection1)
-        cmd4.Parameters.AddWithValue("@Circuito", Principale.TextBoxCircuitoFatture.Text)
-
-        rs = cmd4.ExecuteReader()
-        rs.Read()
-        NumeroFattura = CInt(rs.Item(0))
-        rs.Close()
+        ' Table01, Table03 and the ARTIVA update below use FatturaCorrente as the invoice
+        ' reference, as the customer and line rows do.
+        NumeroFattura = FatturaCorrente
 
         Dim ValCampo1 As String
 
@@ -223,6 +214,9 @@ Errore:
             Dim PERCORSO As String = Application.StartupPath & "\Error.log"
             System.IO.File.AppendAllText(PERCORSO, System.DateTime.Now.Day.ToString & "/" & System.DateTime.Now.Month.ToString & "/" & System.DateTime.Now.Year.ToString & " Ora:" & System.DateTime.Now.Hour & ":" & System.DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
         End If
+        If MyConnection1.State <> ConnectionState.Closed Then
+            MyConnection1.Close()
+        End If
     End Sub
 
     ''' <summary>
@@ -266,6 +260,10 @@ Errore:
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim PERCORSO As String = Application.StartupPath & "\Error.log"
             System.IO.File.AppendAllText(PERCORSO, System.DateTime.Now.Day.ToString & "/" & System.DateTime.Now.Month.ToString & "/" & System.DateTime.Now.Year.ToString & " Ora:" & System.DateTime.Now.Hour & ":" & System.DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
+        Finally
+            If ConnessioneOnline.State <> ConnectionState.Closed Then
+                ConnessioneOnline.Close()
+            End If
         End Try
     End Sub
 
