@@ -17,10 +17,10 @@ Partial Public Class zInsFattura
     ''' rates, the customer, the line items, the reference, the note and the log entry. There is
     ''' no transaction here, so rows written before an error stay in the database.
     ''' </summary>
-    Private Sub emettifattura()
+    Private Function emettifattura() As Boolean
 
-        ' Any runtime error jumps to Errore and skips every later insert and the closing of
-        ' the connection.
+        ' Any runtime error jumps to Errore and skips every later insert. The connection is
+        ' then closed at Errore.
         On Error GoTo Errore
 
         Dim ReOdV As Double
@@ -372,13 +372,7 @@ Partial Public Class zInsFattura
         ' ------------------------------------------------------------------------------------------------------------------
         '
 
-        sSQL = "SELECT max(ID) FROM Fatture"
-        Dim Comm7 As New MySqlCommand(sSQL, objConnection)
-        Dim Reader7 As MySqlDataReader
-        Reader7 = Comm7.ExecuteReader
-        Reader7.Read()
-        Dim IDatt As Integer = Reader7.Item(0)
-        Reader7.Close()
+        Dim IDatt As Integer = CONTO_ANAG
 
         Riferimento = TextBox23.Text
 
@@ -464,12 +458,19 @@ Partial Public Class zInsFattura
         ' Immediata is reset only on the path that finishes without error. After an error it
         ' keeps the value the caller set.
         Immediata = 0
+        emettifattura = True
 
 
 Errore:
         ' The normal path also falls through to this label. Err.Number is 0 there, so nothing
         ' is shown or logged.
         If Err.Number <> 0 Then
+            If Not Read1 Is Nothing AndAlso Not Read1.IsClosed Then
+                Read1.Close()
+            End If
+            If objConnection.State = ConnectionState.Open Then
+                objConnection.Close()
+            End If
 
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.", vbOKOnly)
             Dim myWriter As System.IO.StreamWriter
@@ -480,7 +481,7 @@ Errore:
 
         End If
 
-    End Sub
+    End Function
 
     Private Sub TextBox15_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox15.KeyPress
 
@@ -564,7 +565,7 @@ Errore:
         ' rows, and a payment must be chosen.
         If DataGridView1.RowCount > 0 And (TextBox20.Text <> "" Or TextBox19.Text <> "" And TextBox21.Text <> "") And ComboBox4.Text <> "" Then
 
-            emettifattura()
+            If Not emettifattura() Then Exit Sub
 
             '
             ' Multiazienda
