@@ -279,6 +279,9 @@ errorhandler:
             System.IO.File.AppendAllText(directory, DateTime.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Erl & " in Form " & Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
             Err.Clear()
         End If
+        If objreader2 IsNot Nothing AndAlso Not objreader2.IsClosed Then objreader2.Close()
+        If objReader1 IsNot Nothing AndAlso Not objReader1.IsClosed Then objReader1.Close()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
     End Sub
 
 
