@@ -69,6 +69,12 @@ Partial Public Class zInsOrdinazione
         Exit Sub
 
 ManageError:
+        If objRSAddress IsNot Nothing AndAlso Not objRSAddress.IsClosed Then
+            objRSAddress.Close()
+        End If
+        If objConnection.State = ConnectionState.Open Then
+            objConnection.Close()
+        End If
         ' A nonzero error number counts as True.
         If Err.Number Then
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
@@ -163,7 +169,9 @@ ManageError:
     ''' Toggling the checkbox reloads the supplier details and the radio-button state.
     ''' </summary>
     Private Sub CheckBox1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox1.CheckedChanged
-        riempidaticlienti()
+        If ComboBox1.SelectedIndex >= 0 Then
+            riempidaticlienti()
+        End If
     End Sub
 
     Private Sub riempiMisura()
