@@ -148,14 +148,14 @@ Partial Public Class zInsOrdinazione
 
         End Select
 
-        DataGridView2.Rows(d).Cells(0).Value = (DataGridView2.Rows(d).Cells(0).Value + DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(5).Value) * 1
+        DataGridView2.Rows(d).Cells(0).Value = DataGridView2.Rows(d).Cells(0).Value + DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(5).Value * 1
 
         ' Multiplying by 1 turns the cell text into a number first, so + adds instead of joining
         ' strings. The text is read with the current culture, so "12,50" parses as 12.5 only where
         ' comma is the decimal separator.
         DataGridView2.Rows(d).Cells(2).Value = DataGridView2.Rows(d).Cells(2).Value + DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value * 1
 
-        DataGridView2.Rows(d).Cells(3).Value = (DataGridView2.Rows(d).Cells(3).Value + DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(8).Value) * 1
+        DataGridView2.Rows(d).Cells(3).Value = DataGridView2.Rows(d).Cells(3).Value + DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(8).Value * 1
 
         DataGridView3.Rows(0).Cells(0).Value = DataGridView3.Rows(0).Cells(0).Value + DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value * 1
 
@@ -199,11 +199,11 @@ si:
         End Select
 
         ' With no current row this access raises and the handler runs before any total changes.
-        DataGridView2.Rows(d).Cells(0).Value = (DataGridView2.Rows(d).Cells(0).Value + DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value) * 1
+        DataGridView2.Rows(d).Cells(0).Value = DataGridView2.Rows(d).Cells(0).Value + DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(5).Value * 1
 
         DataGridView2.Rows(d).Cells(2).Value = DataGridView2.Rows(d).Cells(2).Value + DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value * 1
 
-        DataGridView2.Rows(d).Cells(3).Value = (DataGridView2.Rows(d).Cells(3).Value + DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(8).Value) * 1
+        DataGridView2.Rows(d).Cells(3).Value = DataGridView2.Rows(d).Cells(3).Value + DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(8).Value * 1
 
         DataGridView3.Rows(0).Cells(0).Value = DataGridView3.Rows(0).Cells(0).Value + DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value * 1
 
