@@ -64,6 +64,13 @@ Partial Public Class zInsOrdinazione
 ' "Ora:9:7".
 Err_Handler:
 
+        If objDataReader IsNot Nothing AndAlso Not objDataReader.IsClosed Then
+            objDataReader.Close()
+        End If
+        If objConnection.State = ConnectionState.Open Then
+            objConnection.Close()
+        End If
+
         If Err.Number Then
             Dim ErrMessage(4) As String
             ErrMessage(0) = "Unexpected error"
