@@ -212,8 +212,8 @@ Partial Public Class zInsOrdinazione
             Stato = objReader4(11).ToString
             objReader4.Close()
             ' The header is "R" when RadioButton1 is checked, else "CN". For a quick order
-            ' with TextBox20 filled in, "R" is always used. The fallback branch below has no
-            ' such override.
+            ' with TextBox20 filled in, "R" is always used. The fallback branch below applies
+            ' the same override.
             TipoDocumento = ""
             If RadioButton1.Checked = True Then
                 TipoDocumento = "R"
@@ -246,6 +246,9 @@ Partial Public Class zInsOrdinazione
                 Intestazione = "R"
             Else
                 Intestazione = "CN"
+                If Immediata = 1 And TextBox20.Text <> "" Then
+                    Intestazione = "R"
+                End If
             End If
             sSQL = "INSERT INTO ClienteOrdinazione (Fattura,RagSociale,Cognome,Nome,Via,N,CAP,Città,Piva,CF,Stato,Provincia,Intestazione) VALUES (" & ID_Fatture & ",@RagSociale,@Cognome,@Nome,@Via,@N,@CAP,@Citta,@Piva,@CF,@Stato,@Provincia,'" & Intestazione & "')"
             objCommand9 = New MySqlCommand(sSQL, objConnection)
@@ -301,13 +304,13 @@ Partial Public Class zInsOrdinazione
             End If
         Next i
 
-        ' The note row is tied to the highest ID in Ordinazioni and written as quoted text.
+        ' The note row is tied to this order's ID and written as quoted text.
         ' TextBox23 is stored both here and as Validita.
         sSQL = "SELECT max(ID) FROM Ordinazioni"
         objCommand8 = New MySqlCommand(sSQL, objConnection)
         ObjReader2 = objCommand8.ExecuteReader
         ObjReader2.Read()
-        MaxId_Ordinazione = ObjReader2(0)
+        MaxId_Ordinazione = ID_Fatture
         ObjReader2.Close()
         Note = TextBox23.Text
         sSQL = "INSERT INTO Table01 (CampoA3,CampoA4) VALUES ('" & MaxId_Ordinazione & "',@Note)"
@@ -344,7 +347,7 @@ Partial Public Class zInsOrdinazione
             objConnection.Close()
         End If
         ' Immediata goes back to 0 only on this path. When the error handler runs it stays as
-        ' it was and the connection is not closed.
+        ' it was.
         Immediata = 0
         If Err.Number <> 0 Then
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString() & vbCrLf & _
@@ -363,6 +366,9 @@ ErrorHandler:
             ' The log date and time are written without zero padding, and the line is appended
             ' to Error.log next to the executable.
             File.AppendAllText(Application.StartupPath & "\Error.log", Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & DateTime.Now.Minute & " - " & "Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString() & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
+            If objConnection.State <> ConnectionState.Closed Then
+                objConnection.Close()
+            End If
             Exit Sub
         End If
     End Sub
