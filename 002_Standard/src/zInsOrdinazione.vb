@@ -260,6 +260,8 @@ MyEH:
         End If
 MyEH:
         If Err.Number Then
+            If MySQLDR IsNot Nothing AndAlso Not MySQLDR.IsClosed Then MySQLDR.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString _
             & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim carpetta As String = Application.StartupPath + "\Error.log"
