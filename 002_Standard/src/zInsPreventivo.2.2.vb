@@ -148,6 +148,7 @@ gest:
         Dim cmd As MySqlCommand
         Dim strSQL As String
         Dim dr As MySqlDataReader
+        If ComboBox1.SelectedIndex < 0 Then Exit Sub
         If objConnection.State = ConnectionState.Closed Then
             objConnection.Open()
         End If
@@ -199,6 +200,7 @@ gest:
         End If
         Exit Sub
 gest:
+        If dr IsNot Nothing AndAlso Not dr.IsClosed Then dr.Close()
         If Err.Number <> 0 Then
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             System.IO.File.AppendAllText(Application.StartupPath & "\Error.log", Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " " & "Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
