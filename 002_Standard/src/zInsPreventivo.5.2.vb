@@ -262,6 +262,8 @@ Comb5Index_Error:
             sPath = Application.StartupPath & "\Error.log"
             File.AppendAllText(sPath, DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbNewLine)
         End If
+        If objReader IsNot Nothing AndAlso Not objReader.IsClosed Then objReader.Close()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
 
     End Sub
 
@@ -269,7 +271,7 @@ Comb5Index_Error:
 
         ' The steps run in this order: issue, confirm, print, clear the form, reload the customer
         ' list, then fetch the next number.
-        emettifattura()
+        If Not emettifattura() Then Exit Sub
         MsgBox("Preventivo emesso")
         richiedistampa()
         cancellatutto()
