@@ -68,15 +68,15 @@ Partial Public Class zInsRicevutaFiscale
 
         Exit Sub
 ErrorHandler:
-        ' Turning off the handler first means an error while logging is raised to the caller
-        ' instead of jumping back here.
-        On Error GoTo 0
+        ' The handler is turned off only after logging, so that Err still holds the error while
+        ' it is reported.
         If Err.Number <> 0 Then
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString() & vbNewLine & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim filepath As String = Application.StartupPath & "\" & "Error.log"
             Dim messaggio = DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString() & " - Descrizione Tecnica: " & Err.Description & vbNewLine
             File.AppendAllText(filepath, messaggio)
         End If
+        On Error GoTo 0
 
     End Sub
 
@@ -132,13 +132,13 @@ ErrorHandler:
         End If
         Exit Sub
 ErrorHandler:
-        On Error GoTo 0
         If Err.Number <> 0 Then
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString() & vbNewLine & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim filepath As String = Application.StartupPath & "\" & "Error.log"
             Dim messaggio = DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString() & " - Descrizione Tecnica: " & Err.Description & vbNewLine
             File.AppendAllText(filepath, messaggio)
         End If
+        On Error GoTo 0
     End Sub
 
     Private Sub riempiiva()
@@ -213,13 +213,13 @@ ErrorHandler:
         End If
         Exit Sub
 ErrorHandler:
-        On Error GoTo 0
         If Err.Number <> 0 Then
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString() & vbNewLine & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim filepath As String = Application.StartupPath & "\" & "Error.log"
             Dim messaggio = DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString() & " - Descrizione Tecnica: " & Err.Description & vbNewLine
             File.AppendAllText(filepath, messaggio)
         End If
+        On Error GoTo 0
     End Sub
 
     Private Sub riempidaticlienti()
@@ -290,12 +290,18 @@ ErrorHandler:
         End If
         Exit Sub
 ErrorHandler:
-        On Error GoTo 0
         If Err.Number <> 0 Then
             MsgBox("Unexpected error" & Str(Err.Number) & " in Form " & Me.Name.ToString() & vbNewLine & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim filepath As String = Application.StartupPath & "\" & "Error.log"
             Dim messaggio = DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString() & " - Descrizione Tecnica: " & Err.Description & vbNewLine
             File.AppendAllText(filepath, messaggio)
+        End If
+        On Error GoTo 0
+        If myReader IsNot Nothing AndAlso Not myReader.IsClosed Then
+            myReader.Close()
+        End If
+        If objConnection.State = ConnectionState.Open Then
+            objConnection.Close()
         End If
     End Sub
 
