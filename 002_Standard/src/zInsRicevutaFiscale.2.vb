@@ -83,6 +83,12 @@ Err_Sub:
             Dim myfile As String = Application.StartupPath & "\Error.log"
             ' Appends one line per error to Error.log in the startup folder.
             Dim studentNames(17) As String : studentNames(0) = Date.Now.Day.ToString : studentNames(1) = "/" : studentNames(2) = Date.Now.Month.ToString : studentNames(3) = "/" : studentNames(4) = Date.Now.Year.ToString : studentNames(5) = " Ora:" : studentNames(6) = Date.Now.Hour() : studentNames(7) = ":" : studentNames(8) = Date.Now.Minute() : studentNames(9) = " - Error Number: " : studentNames(10) = Err.Number : studentNames(11) = " Line:" : studentNames(12) = Err.Erl : studentNames(13) = " in Form " : studentNames(14) = Me.Name.ToString : studentNames(15) = " - Descrizione Tecnica: " : studentNames(16) = Err.Description : studentNames(17) = vbNewLine : File.AppendAllText(myfile, String.Concat(studentNames))
+            If reader IsNot Nothing AndAlso Not reader.IsClosed Then
+                reader.Close()
+            End If
+            If objConnection.State = ConnectionState.Open Then
+                objConnection.Close()
+            End If
         Else
             Exit Sub
         End If
