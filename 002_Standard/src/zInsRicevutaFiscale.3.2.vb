@@ -89,6 +89,8 @@ Partial Public Class zInsRicevutaFiscale
             MsgBox("Unexpected error" & " " & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             File.AppendAllText(Application.StartupPath + "\Error.log", DateTime.Now.Day.ToString + "/" + DateTime.Now.Month.ToString + "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number.ToString & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
         End If
+        If objReader IsNot Nothing AndAlso Not objReader.IsClosed Then objReader.Close()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
         Exit Sub
     End Sub
 
@@ -138,6 +140,8 @@ Partial Public Class zInsRicevutaFiscale
             MsgBox("Unexpected error" & " " & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             File.AppendAllText(Application.StartupPath + "\Error.log", DateTime.Now.Day.ToString + "/" + DateTime.Now.Month.ToString + "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number.ToString & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
         End If
+        If objReader IsNot Nothing AndAlso Not objReader.IsClosed Then objReader.Close()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
         Exit Sub
     End Sub
 
@@ -382,11 +386,11 @@ Partial Public Class zInsRicevutaFiscale
                 tmp = 3
         End Select
 
-        DataGridView2.Rows(tmp).Cells(0).Value = (DataGridView2.Rows(tmp).Cells(0).Value + DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(5).Value) * 1
+        DataGridView2.Rows(tmp).Cells(0).Value = DataGridView2.Rows(tmp).Cells(0).Value + DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(5).Value * 1
         ' The "* 1" binds to the line value alone, turning it into a number so that + adds to the
         ' running total rather than joining two strings.
         DataGridView2.Rows(tmp).Cells(2).Value = DataGridView2.Rows(tmp).Cells(2).Value + DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value * 1
-        DataGridView2.Rows(tmp).Cells(3).Value = (DataGridView2.Rows(tmp).Cells(3).Value + DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(8).Value) * 1
+        DataGridView2.Rows(tmp).Cells(3).Value = DataGridView2.Rows(tmp).Cells(3).Value + DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(8).Value * 1
 
         ' The grand totals follow the same pattern as the per-rate row: line column 7 goes into
         ' column 0 here and line column 8 into column 1.
