@@ -68,7 +68,9 @@ ErrorHandler:
         Dim IMP2 As Double
         Dim IMP22 As Object
         Dim IVA As Integer
+        Dim rigaAggiunta As Boolean = False
         DataGridView1.Rows.Add(1)
+        rigaAggiunta = True
         ' Exactly one comma in the typed price means it already has decimals. Otherwise ",00" is
         ' appended, so "12" is shown as "12,00". The output relies on a comma as the decimal
         ' separator.
@@ -119,6 +121,11 @@ ErrorHandler:
             IMP22 = Math.Round((IMP2 + ((IMP2 - (TOT2 / TOT1)) * IVA) / 100) * TOT1 - TOT2, 2, MidpointRounding.AwayFromZero)
             DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(8).Value = IMP22
         Else
+            If UBound(Split(TextBox12.Text, ",")) = 1 Then
+                coma = ""
+            Else
+                coma = ",00"
+            End If
             Double.TryParse(TextBox12.Text, PREZZO)
             arrotondato = Math.Round(PREZZO, 3, MidpointRounding.AwayFromZero)
             ' The text is parsed back into a Double, so the ",00" suffix only reads correctly
@@ -139,6 +146,9 @@ ErrorHandler:
             Dim scrive As String
             scrive = DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf
             File.AppendAllText(ende, scrive)
+            If rigaAggiunta AndAlso DataGridView1.Rows.Count > 0 Then
+                DataGridView1.Rows.RemoveAt(DataGridView1.Rows.Count - 1)
+            End If
             Exit Sub
         End If
     End Sub
