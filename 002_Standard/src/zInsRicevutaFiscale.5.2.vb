@@ -242,6 +242,8 @@ gestione:
         Dim logFile As String
         logFile = Application.StartupPath & "\Error.log"
         File.AppendAllText(logFile, System.DateTime.Now.Day.ToString & "/" & System.DateTime.Now.Month.ToString & "/" & System.DateTime.Now.Year.ToString & " Ora:" & System.DateTime.Now.Hour & ":" & System.DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
+        If reader IsNot Nothing AndAlso Not reader.IsClosed Then reader.Close()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
     End Sub
     ''' <summary>
     ''' Funzione chiamata dal bottone Emetti Fattura che controlla se l'utente hà inserito almeno un articolo nella lista degli
