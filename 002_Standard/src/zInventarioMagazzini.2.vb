@@ -160,7 +160,7 @@ Partial Public Class zInventarioMagazzini
                     ' The decimal padding treats a comma as the decimal separator. With no comma
                     ' the text gets ",00", so "12" becomes "12,00". With exactly one comma it gets
                     ' "0", so "12,5" becomes "12,50".
-                    H4D = H4.ToString.Substring(0, H4.ToString.IndexOf(",") + 2)
+                    H4D = H4.ToString.Substring(0, Math.Min(H4.ToString.Length, H4.ToString.IndexOf(",") + 3))
                     If UBound(Split(H4, ",")) = 1 Then
                         If H4.ToString.LastIndexOf(",") = H4.ToString.Length - 2 Then Y = 10 : A7 = ("0") Else If H4D.LastIndexOf(",") = H4D.Length - 1 Then Y = 20 : A7 = ("00") Else A7 = ""
                     Else
@@ -223,7 +223,7 @@ Partial Public Class zInventarioMagazzini
 
                 If CheckBox3.Checked = True Then
                     H9 = "  PrezzoV: € " & DataGridView1.Rows(I).Cells(10).Value
-                    H9D = H9.ToString.Substring(0, H9.ToString.IndexOf(",") + 2)
+                    H9D = H9.ToString.Substring(0, Math.Min(H9.ToString.Length, H9.ToString.IndexOf(",") + 3))
                     If UBound(Split(CType(H9, String), ",")) = 1 Then
                         If H9.ToString.LastIndexOf(",") = H9.ToString.Length - 2 Then Y = 10 : A7 = ("0") Else If H9D.LastIndexOf(",") = H9D.Length - 1 Then Y = 20 : A7 = ("00") Else A7 = ""
                     Else
@@ -279,7 +279,7 @@ Partial Public Class zInventarioMagazzini
                     Dim valoreTotaleD As Object
                     valoreTotale = DataGridView1.Rows(I).Cells(1).Value * DataGridView1.Rows(I).Cells(5).Value * 1
                     valoreTotaleArray = "  Valore Tot: € " + valoreTotale.ToString
-                    valoreTotaleD = valoreTotaleArray.ToString.Substring(0, valoreTotaleArray.ToString.IndexOf(",") + 2)
+                    valoreTotaleD = valoreTotaleArray.ToString.Substring(0, Math.Min(valoreTotaleArray.ToString.Length, valoreTotaleArray.ToString.IndexOf(",") + 3))
                     If UBound(Split(valoreTotaleArray, ",")) = 1 Then
                         If valoreTotaleArray.ToString.LastIndexOf(",") = valoreTotaleArray.ToString.Length - 2 Then Y = 10 : A7 = ("0") Else If valoreTotaleD.LastIndexOf(",") = valoreTotaleD.Length - 1 Then Y = 20 : A7 = ("00") Else A7 = ""
                     Else
@@ -316,9 +316,10 @@ Partial Public Class zInventarioMagazzini
             Dim elencoMancanti As String = ("")
             Dim contaArticoli As Integer = 0
             For indice = 0 To DataGridView1.Rows.Count - 1
-                ' An empty quantity or price cell makes CDbl raise an error, which jumps to
-                ' PROC_ERR before the totals are drawn.
-                Dim valoreRiga As String = (CDbl(DataGridView1.Rows(indice).Cells(5).Value.ToString) * CDbl(DataGridView1.Rows(indice).Cells(1).Value.ToString))
+                ' An empty quantity or price cell leaves valoreRiga empty, so the row is counted
+                ' as missing a value.
+                Dim valoreRiga As String = ""
+                If DataGridView1.Rows(indice).Cells(1).Value.ToString <> "" And DataGridView1.Rows(indice).Cells(5).Value.ToString <> "" Then valoreRiga = (CDbl(DataGridView1.Rows(indice).Cells(5).Value.ToString) * CDbl(DataGridView1.Rows(indice).Cells(1).Value.ToString))
                 If Double.TryParse(valoreRiga, valoreArticolo) Then
                     totValore = totValore + valoreArticolo
                 Else
@@ -327,14 +328,14 @@ Partial Public Class zInventarioMagazzini
                 End If
                 ' This adds up quantities, not rows, so the article count is the total number of
                 ' pieces.
-                contaArticoli = contaArticoli + DataGridView1.Rows(indice).Cells(1).Value
+                If DataGridView1.Rows(indice).Cells(1).Value.ToString <> "" Then contaArticoli = contaArticoli + DataGridView1.Rows(indice).Cells(1).Value
             Next
             ' Midpoint values round away from zero, so 0.125 becomes 0.13.
             totValore = Math.Round(totValore, 2, MidpointRounding.AwayFromZero)
             Dim totValoreArray As Object
             Dim totValoreD As Object
             totValoreArray = totValore.ToString
-            totValoreD = totValoreArray.ToString.Substring(0, totValoreArray.ToString.IndexOf(",") + 2)
+            totValoreD = totValoreArray.ToString.Substring(0, Math.Min(totValoreArray.ToString.Length, totValoreArray.ToString.IndexOf(",") + 3))
             If UBound(Split(totValoreArray, ",")) = 1 Then
                 If totValoreArray.ToString.LastIndexOf(",") = totValoreArray.ToString.Length - 2 Then
                     Y = 10
