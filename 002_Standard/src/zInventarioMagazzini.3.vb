@@ -132,6 +132,9 @@ Partial Public Class zInventarioMagazzini
                     ' that row, while the quantity comes from the sum.
                     objDR.Read()
 
+                    If objConnectionbis.State = ConnectionState.Open Then
+                        objConnectionbis.Close()
+                    End If
                     If objConnectionbis.State = ConnectionState.Closed Then
                         objConnectionbis.Open()
                     End If
