@@ -278,6 +278,7 @@ Partial Public Class zInventarioMagazzini
         Dim varPrezzo As Double
         For count1 = 0 To DataGridView1.Rows.Count - 1
 
+            Array.Clear(arraycampoN, 0, arraycampoN.Length)
             For count2 = 0 To 3
                 ' Splits the code in column 0 into 250-character chunks for Note1 to Note4. A
                 ' 600-character value gives chunks 0-249, 250-499 and 500-599, then stops and
@@ -445,7 +446,6 @@ Partial Public Class zInventarioMagazzini
                 CheckBox16.Checked = False
                 CheckBox17.Checked = False
                 CheckBox18.Checked = False
-                ComboBox1.SelectedItem = "Tutti"
                 riempilista()
                 adegua20()
                 'FATTO
