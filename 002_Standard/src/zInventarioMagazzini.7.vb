@@ -299,6 +299,8 @@ labelcomune:
 
         For j As Integer = 0 To Me.DataGridView1.Rows.Count - 1
 
+            Array.Clear(codi, 0, codi.Length)
+
             For k As Integer = 0 To 3
                 ' Column 0 is split into 250-character pieces for Note1 to Note4. For a
                 ' 600-character code the pieces are 0-249, 250-499 and 500-599, and the loop
@@ -485,7 +487,6 @@ labelcomune:
                 CheckBox16.Checked = False
                 CheckBox17.Checked = False
                 CheckBox18.Checked = False
-                ComboBox1.SelectedItem = "Tutti"
 
                 riempilista()
 
