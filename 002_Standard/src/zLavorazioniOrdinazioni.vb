@@ -212,6 +212,7 @@ E1:
 
         Else
             modifica()
+            cancella()
         End If
         ' The grid is reloaded after both insert and update so it shows the stored values.
         riempilista()
@@ -220,6 +221,7 @@ E1:
 
 
     Private Sub salvanuovo()
+        On Error GoTo E1
 
 
         Dim myNote(3) As String
@@ -308,7 +310,11 @@ E1:
             MsgBox("La rata è stata inserita.")
         End If
 
+E1:
         If Err.Number <> 0 Then
+            If objConnection.State = ConnectionState.Open Then
+                objConnection.Close()
+            End If
             MsgBox("Unexpected error" & Err.Number.ToString + " in Form " + Me.Name.ToString + vbCrLf + "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim ErrFileName As String = Application.StartupPath & "\Error.log"
             File.AppendAllText(ErrFileName, Date.Now.Day.ToString + "/" + Date.Now.Month.ToString + "/" + Date.Now.Year.ToString + " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & _
@@ -402,6 +408,9 @@ E1:
 
 E1:
         If Err.Number <> 0 Then
+            If objConnection.State = ConnectionState.Open Then
+                objConnection.Close()
+            End If
             MsgBox("Unexpected error" & Err.Number.ToString + " in Form " + Me.Name.ToString + vbCrLf + "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim ErrFileName As String = Application.StartupPath & "\Error.log"
             File.AppendAllText(ErrFileName, Date.Now.Day.ToString + "/" + Date.Now.Month.ToString + "/" + Date.Now.Year.ToString + " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & _
