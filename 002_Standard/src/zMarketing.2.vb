@@ -103,6 +103,7 @@ Partial Public Class zMarketing
             objConnection.Close()
         End If
 
+        Try
         If num1 > 0 Then
 
             strSQL = "SELECT CampoA11 FROM (SELECT Distinct(CampoA11) FROM Table20) as T1 ORDER BY CampoA11"
@@ -205,6 +206,7 @@ Partial Public Class zMarketing
             TextBox3.Text = "€ " & totV3
 
         End If
+        Finally
 
         If objConnectionbis.State = ConnectionState.Open Then
             objConnectionbis.Close()
@@ -222,6 +224,7 @@ Partial Public Class zMarketing
         If objConnectioncin.State = ConnectionState.Open Then
             objConnectioncin.Close()
         End If
+        End Try
 
     End Sub
 
@@ -298,10 +301,11 @@ Partial Public Class zMarketing
             For i = 0 To num - 1
 
                 objReader1.Read()
+                If objReader1.Item(0).ToString.Length < 10 Then Continue For
                 ' Only the first 10 characters of the date's text form are converted back to Date,
                 ' which drops the time part.
                 data = objReader1.Item(0).ToString.Substring(0, 10)
-                sesso = objReader1.Item(1)
+                sesso = objReader1.Item(1).ToString
                 ' A record counts as male if SESSO is "M" or contains "masch" or "uomo"
                 ' (case-sensitive). Any other non-empty value counts as female, and an empty value
                 ' counts as a company.
