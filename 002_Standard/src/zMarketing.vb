@@ -142,9 +142,9 @@ Partial Public Class zMarketing
 
             dReaderMax.Read()
 
-            ' MAX over an empty table is NULL, so CDbl throws and dblvenita stays 0. That gives a
-            ' band width of 1.
-            dblvenita = CDbl(dReaderMax(0))
+            ' MAX over an empty table is NULL, so dblvenita stays 0. That gives a band width of
+            ' 1.
+            If Not IsDBNull(dReaderMax(0)) Then dblvenita = CDbl(dReaderMax(0))
 
             dReaderMax.Close()
 
