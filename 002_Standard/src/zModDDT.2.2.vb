@@ -44,6 +44,8 @@ MUOVIti:
         ' The normal path also falls through to this label. Err.Number is 0 then, so no message is
         ' shown and nothing is logged.
         If Err.Number Then
+            If objReadercerca IsNot Nothing AndAlso Not objReadercerca.IsClosed Then objReadercerca.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim fs As String = Application.StartupPath & "\Error.log"
             ' Date parts are not zero-padded, so 9:05 on 3 March is logged as "3/3/yyyy Ora:9:5".
