@@ -81,15 +81,17 @@ Partial Public Class zModDDT
             impo = Math.Round(((prezzounitario + ((prezzounitario - (prezzototale / perciva)) * aliquota / 100)) * perciva) - prezzototale, 2, MidpointRounding.AwayFromZero)
             DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(8).Value = impo
         Else
-            ' The unit amount with VAT, less the discount, is rounded to 2 places before it is
-            ' multiplied by quantity. Example: price 10, rate 20, discount 0, quantity 3 gives 12
+            ' The unit amount with VAT is rounded to 2 places and multiplied by quantity, then the
+            ' discount comes off once. Example: price 10, rate 20, discount 0, quantity 3 gives 12
             ' * 3 = 36.
-            DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(8).Value = Math.Round(DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(4).Value + (DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(4).Value * (DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(6).Value / 100)) - DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value, 2, MidpointRounding.AwayFromZero) * DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(1).Value
+            DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(8).Value = Math.Round(DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(4).Value + (DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(4).Value * (DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(6).Value / 100)), 2, MidpointRounding.AwayFromZero) * DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(1).Value - DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value
         End If
 ' This label is also reached by normal flow, so Err.Number tells a real failure apart from a
 ' normal exit.
 errore:
         If Err.Number <> 0 Then
+            DataGridView1.Rows.RemoveAt(DataGridView1.Rows.Count - 1)
+            Call controlloartiva()
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbNewLine & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim MyFile As String = Application.StartupPath & "\Error.log"
             IO.File.AppendAllText(MyFile, DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbNewLine)
@@ -188,10 +190,18 @@ errore:
 
     ''' <summary>
     ''' ARTIVA ends at 1 if any line has rate 0, because Exit For stops at the first one. With no
-    ''' lines the loop never runs and ARTIVA and the controls stay as they were.
+    ''' lines ARTIVA and the controls are reset to the non-exempt state.
     ''' </summary>
     Private Sub controlloartiva()
         Dim i As Integer
+        If DataGridView1.RowCount = 0 Then
+            ARTIVA = 0
+            ComboBox6.Enabled = True
+            ComboBox6.Visible = False
+            TextBox13.Visible = False
+            Label17.Visible = False
+            Label18.Visible = False
+        End If
         For i = 0 To DataGridView1.RowCount - 1
             If DataGridView1.Rows(i).Cells(6).Value = "0" Then
                 ARTIVA = 1
@@ -296,6 +306,8 @@ errore:
         End If
 errore:
         If Err.Number <> 0 Then
+            If objDataReader IsNot Nothing AndAlso Not objDataReader.IsClosed Then objDataReader.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbNewLine & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim MyFile As String = Application.StartupPath & "\Error.log"
             IO.File.AppendAllText(MyFile, DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbNewLine)
