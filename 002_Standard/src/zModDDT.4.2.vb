@@ -61,6 +61,7 @@ Partial Public Class zModDDT
 
         ' All commands share this one connection. Connector/NET allows only one open reader per
         ' connection, so each reader below must be closed before the next command runs.
+        Try
         If objConnection.State = ConnectionState.Closed Then
 
             Call objConnection.Open()
@@ -304,13 +305,13 @@ Partial Public Class zModDDT
             Descr = DataGridView1.Rows(i).Cells(3).Value
             DescrBis = DataGridView1.Rows(i).Cells(0).Value
             ' Prices, rates and discounts are typed with a decimal comma; replacing it with a
-            ' point makes "12,50" arrive as "12.50". These three cells are read with ToString, so
-            ' an empty cell in any of them stops the save at that row.
-            Prezzo = DataGridView1.Rows(i).Cells(1).Value.ToString.Replace(",", ".")
+            ' point makes "12,50" arrive as "12.50". These three cells are read with
+            ' Convert.ToString, so an empty cell in any of them is read as an empty string.
+            Prezzo = Convert.ToString(DataGridView1.Rows(i).Cells(1).Value).Replace(",", ".")
             Quantita = DataGridView1.Rows(i).Cells(2).Value
-            Aliquota = DataGridView1.Rows(i).Cells(4).Value.ToString.Replace(",", ".")
+            Aliquota = Convert.ToString(DataGridView1.Rows(i).Cells(4).Value).Replace(",", ".")
             tiva = DataGridView1.Rows(i).Cells(6).Value
-            Sconto = DataGridView1.Rows(i).Cells(7).Value.ToString.Replace(",", ".")
+            Sconto = Convert.ToString(DataGridView1.Rows(i).Cells(7).Value).Replace(",", ".")
             CodProd = DataGridView1.Rows(i).Cells(2).Value
 
             ' aliquot is declared outside the loop and never reset, so a tiva value other than
@@ -437,10 +438,12 @@ Partial Public Class zModDDT
         If objConnection.State = ConnectionState.Open Then
             Call objConnection.Close()
         End If
+        Finally
         'Chiude la connessione al db
         If objConnection.State = ConnectionState.Open Then
             Call objConnection.Close()
         End If
+        End Try
 
         ' This block runs only if Err holds a number at this point. It shows the number and
         ' appends one line to Error.log in the application folder, dated day/month/year, with Erl
@@ -467,12 +470,12 @@ Partial Public Class zModDDT
     End Sub
 
     ''' <summary>
-    ''' TextBox12 is cleared only when it holds exactly "0,00". Any other content is left as it is.
+    ''' TextBox15 is cleared only when it holds exactly "0,00". Any other content is left as it is.
     ''' </summary>
     Private Sub TextBox15_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBox15.MouseClick
 
-        If TextBox12.Text = "0,00" Then
-            TextBox12.Text = ""
+        If TextBox15.Text = "0,00" Then
+            TextBox15.Text = ""
         End If
 
     End Sub
@@ -488,8 +491,8 @@ Partial Public Class zModDDT
 
     Private Sub TextBox16_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBox16.MouseClick
 
-        If TextBox12.Text = "0,00" Then
-            TextBox12.Text = ""
+        If TextBox16.Text = "0,00" Then
+            TextBox16.Text = ""
         End If
 
     End Sub
@@ -505,8 +508,8 @@ Partial Public Class zModDDT
 
     Private Sub TextBox17_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBox17.MouseClick
 
-        If TextBox12.Text = "0,00" Then
-            TextBox12.Text = ""
+        If TextBox17.Text = "0,00" Then
+            TextBox17.Text = ""
         End If
 
     End Sub
