@@ -94,6 +94,9 @@ Partial Public Class zModDDT
 Gestione:
         'Gestione degli errori
         If Err.Number <> 0 Then
+            If objReader IsNot Nothing AndAlso Not objReader.IsClosed Then objReader.Close()
+            If objReader3 IsNot Nothing AndAlso Not objReader3.IsClosed Then objReader3.Close()
+            If objConnection.State <> ConnectionState.Closed Then objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString() & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
 
             Dim PERCORSO As String = Application.StartupPath & "\Error.log"
@@ -201,6 +204,7 @@ Gestione:
 Gestione:
         'Gestione degli errori
         If Err.Number <> 0 Then
+            If objConnection.State <> ConnectionState.Closed Then objConnection.Close()
 
             MsgBox("Unexpected error" & Err.Number.ToString() & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
 
@@ -228,11 +232,11 @@ Gestione:
         If ComboBox9.Text <> "Selezionare" Then
 
             ComboBox7.Enabled = True
-            ' CHIAMO GLI EVENTI PER RIEMPIRE I NUMERI , I DATI DELLE FATTURA E CLIENTE IN BASE AL VALORE DEI MESI
-            Call riempinumeri()
-            ' Runs after riempinumeri, so it follows the loading of the first note that
+            ' Runs before riempinumeri, so it does not clear the first note that
             ' SelectedIndex = 0 triggers.
             Call cancellafattura()
+            ' CHIAMO GLI EVENTI PER RIEMPIRE I NUMERI , I DATI DELLE FATTURA E CLIENTE IN BASE AL VALORE DEI MESI
+            Call riempinumeri()
 
         End If
 
