@@ -103,7 +103,7 @@ Partial Public Class zInsFattura
                 valnegoz = valnegoz & ",'0'"
             End If
         Next
-        strdatimysq = "INSERT INTO Fatture (Numero,Giorno,Mese,Anno,Pagamento,ST,SIN,SIM,ARTIVA,Numerazione,Circuito,Operazione," & negoz & ",iva1,iva2,iva3,iva4) VALUES (" & mys2 & "," & giorno & "," & mese & "," & anno & ",@Pagamento,@ST,@SIN,@SIM,@ARTIVA,@Numerazione,@Circuito,'INS'" & valnegoz & ",@iva1,@iva2,@iva3,@iva4)"
+        strdatimysq = "INSERT INTO Fatture (Numero,Giorno,Mese,Anno,Pagamento,ST,SIN,SIM,ARTIVA,Numerazione,Circuito,Operazione" & negoz & ",iva1,iva2,iva3,iva4) VALUES (" & mys2 & "," & giorno & "," & mese & "," & anno & ",@Pagamento,@ST,@SIN,@SIM,@ARTIVA,@Numerazione,@Circuito,'INS'" & valnegoz & ",@iva1,@iva2,@iva3,@iva4)"
         Trans = ConnessioneExp.BeginTransaction()
         cmdexp = New MySqlCommand(strdatimysq, ConnessioneExp, Trans)
         cmdexp.Parameters.AddWithValue("@Circuito", Principale.TextBoxCircuitoFatture.Text)
@@ -185,19 +185,9 @@ Partial Public Class zInsFattura
             cmdexpUp.Parameters.AddWithValue("@Prez3", PrezInk3.Replace(",", "."))
             da1exp = cmdexpUp.ExecuteScalar()
         Next
-        Dim MaxFattExp As Integer
-        Dim cmdMax As MySqlCommand
-        Dim datiMax As MySqlDataReader
-        ' The notes row and the ARTIVA update are keyed to the highest ID in the circuit, while
-        ' the line items use the ID read back above. The two match only if no other invoice for
-        ' this circuit was inserted in between.
-        strdatimysq = "SELECT max(ID) FROM Fatture WHERE Circuito=@Circuito"
-        cmdMax = New MySqlCommand(strdatimysq, ConnessioneExp, Trans)
-        cmdMax.Parameters.AddWithValue("@Circuito", Principale.TextBoxCircuitoFatture.Text)
-        datiMax = cmdMax.ExecuteReader()
-        datiMax.Read()
-        MaxFattExp = datiMax(0)
-        datiMax.Close()
+        ' The notes row and the ARTIVA update are keyed to the ID read back above, the same one
+        ' the line items use.
+        Dim MaxFattExp As Integer = mys2
         Dim Note1 As String
         Note1 = Me.TextBox23.Text()
         strdatimysq = "INSERT INTO Table01 (CampoA1,CampoA2,Circuito) VALUES ('" & MaxFattExp & "',@CampoA2,@Circuito)"
