@@ -164,16 +164,9 @@ Partial Public Class InsFattura
 
         Next
 
-        SQLLv = "SELECT max(ID) FROM Fatture WHERE Circuito=@Circuito"
-        Dim CmdIdTot3 As New MySqlCommand(SQLLv, ConOnline, Trans)
-        CmdIdTot3.Parameters.AddWithValue("@Circuito", Principale.TextBoxCircuitoFatture.Text)
-        Dim ReadIdTot3 As MySqlDataReader
-        ReadIdTot3 = CmdIdTot3.ExecuteReader()
-        ReadIdTot3.Read()
-        ' Table01 and Table03 rows are linked through the highest ID in this Circuito. They do not
-        ' use the ID read into NumeroFattura.
-        Dim IDREMOTO As Integer = CInt(ReadIdTot3(0))
-        ReadIdTot3.Close()
+        ' Table01 and Table03 rows are linked through the ID read into NumeroFattura, as the
+        ' customer and line rows are.
+        Dim IDREMOTO As Integer = NumeroFattura
 
         Dim AppoggioTableA2 As String = TextBox23.Text
 
