@@ -193,7 +193,7 @@ Err_Handler:
         If DataGridView1.RowCount > 0 And ((TextBox20.Text <> "") Or (TextBox19.Text <> "") And (TextBox21.Text <> "")) And (ComboBox4.Text <> "") Then
 
 
-            emettifattura()
+            If Not emettifattura() Then Exit Sub
 
             MsgBox("Fattura emessa")
             ' The print prompt comes before cancellatutto, which empties the rows and customer
