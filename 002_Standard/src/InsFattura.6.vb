@@ -11,7 +11,7 @@ Partial Public Class InsFattura
     Friend WithEvents TextBox16 As System.Windows.Forms.TextBox
     Friend WithEvents TextBox17 As System.Windows.Forms.TextBox
 
-    Private Sub emettifattura()
+    Private Function emettifattura() As Boolean
         'LETTURA DATI
         On Error GoTo L0
 
@@ -355,13 +355,7 @@ Partial Public Class InsFattura
         Next
 
         'Ricavo Numero Documento Nuovi Dati da Inserire nella Tabella Storico
-        MySQL = "SELECT max(ID) FROM Fatture"
-        Mycommand = New OleDbCommand(MySQL, Me.objConnection)
-        Mydatareader0 = Mycommand.ExecuteReader
-        Mydatareader0.Read()
-
-        I1 = Mydatareader0(0)
-        Mydatareader0.Close()
+        I1 = NUMERO
 
         QA = TextBox23.Text
 
@@ -428,14 +422,16 @@ Partial Public Class InsFattura
 
         If objConnection.State = ConnectionState.Open Then objConnection.Close()
         Immediata = 0
+        emettifattura = True
 
 L0:
         If Err.Number <> 0 Then
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim path As String = Application.StartupPath & "\" & "Error.log"
             System.IO.File.AppendAllText(path, "" & Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
         End If
-    End Sub
+    End Function
 
     Private Sub TextBox15_KeyPress(ByVal sender As System.Object, _
             ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox15.KeyPress
