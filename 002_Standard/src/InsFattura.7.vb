@@ -69,7 +69,7 @@ Partial Public Class InsFattura
         ' And binds tighter than Or. The test therefore needs TextBox20, or both TextBox19 and
         ' TextBox21, besides rows and a ComboBox4 value. All operands are evaluated.
         If DataGridView1.RowCount > 0 And (TextBox20.Text <> "" Or TextBox19.Text <> "" And TextBox21.Text <> "") And ComboBox4.Text <> "" Then
-            emettifattura()
+            If Not emettifattura() Then Exit Sub
             ' TextBoxFOL is compared as a number, so its text must be numeric. Nonzero selects the
             ' online flow here and below.
             If Principale.TextBoxFOL.Text <> 0 Then UpFatturaOnLine()
