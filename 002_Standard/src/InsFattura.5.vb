@@ -225,7 +225,7 @@ Errore:
         ' filled, or both TextBox19 and TextBox21 are filled), and ComboBox4 has a value. And and
         ' Or here evaluate every operand.
         If DataGridView1.RowCount > 0 And ((Not TextBox20.Text = "") Or (Not TextBox19.Text = "") And (Not TextBox21.Text = "")) And (Not ComboBox4.Text = "") Then
-            emettifattura()
+            If Not emettifattura() Then Exit Sub
             MsgBox("Fattura emessa")
             richiedistampa()
             cancellatutto()
