@@ -22,7 +22,7 @@ PrintDocument1.PrintPage
         Dim F, F0, F1, F2, F3, F4 As Font
 
 
-        ' The connection opened here is closed near the end only when no error jumps to L0.
+        ' The connection opened here is closed near the end, or at L0 when an error jumps there.
         If objConnection.State = ConnectionState.Closed Then objConnection.Open()
         c.Connection = objConnection
 
@@ -742,7 +742,7 @@ PrintDocument1.PrintPage
             ENDC = 0
             NumPagParziale = 1
             NumeroRighe = 0
-            ' This is recomputed for the next print run, and each grid row needs Int(length / 35)
+            ' This is recomputed for the next print run, and each grid row needs (length - 1) \ 35
             ' + 1 lines.
             For tot = 0 To DataGridView1.Rows.Count - 1
                 NumeroRighe = NumeroRighe + ((DataGridView1.Rows(tot).Cells(3).Value.ToString.Length - 1) \ 35 + 1)
@@ -775,6 +775,7 @@ L0:
             ' Closing the connection also closes the header reader if the error came before it was
             ' closed.
             If objConnection.State = ConnectionState.Open Then objConnection.Close()
+            STARTC = 0 : ENDC = 0 : NumPagParziale = 1 : RIGHEfatte = 0 : RigaI = 0
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbNewLine & "Contattare il Fornitore del Software per segnalare l'errore.")
             File.AppendAllText(Application.StartupPath & "\Error.log", DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbNewLine)
             Exit Sub
