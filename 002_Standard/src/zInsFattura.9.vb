@@ -610,11 +610,13 @@ Partial Public Class zInsFattura
             e.HasMorePages = True
             NumPagParziale += 1
         End If
+        FONT8.Dispose() : FONT10.Dispose() : FONT11B.Dispose() : FONT10B.Dispose() : FONT16B.Dispose() : font7b.Dispose()
 
 
         If objConnection.State = ConnectionState.Open Then objConnection.Close()
 L0:
         If Err.Number <> 0 Then
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             STARTC = 0
             ENDC = 0
             NumPagParziale = 1
