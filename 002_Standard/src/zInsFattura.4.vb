@@ -192,7 +192,7 @@ Gestione_Errore:
 
     Private Sub TextBox10_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox10.TextChanged
         ' Empty or non-numeric text makes the conversion below raise an error, which jumps to the
-        ' empty handler, so Button5 keeps its previous state.
+        ' handler, where Button5 is disabled.
         On Error GoTo Gestione_Errore
         Dim listino As Double
         Dim netto As Double
@@ -209,6 +209,7 @@ Gestione_Errore:
         End If
         Exit Sub
 Gestione_Errore:
+        Button5.Enabled = False
     End Sub
 
     Private Sub TextBox11_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox11.TextChanged
@@ -299,6 +300,8 @@ Gestione_Errore:
 
         Exit Sub
 Gestione_Errore:
+        Button5.Enabled = False
+        Button4.Enabled = (TextBox12.Text <> "") And (ComboBox3.Text <> "") And (ComboBox3.Text <> "Esente")
     End Sub
 
     Private Sub TextBox14_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox14.KeyPress
