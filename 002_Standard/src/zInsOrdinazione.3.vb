@@ -509,7 +509,8 @@ Partial Public Class zInsOrdinazione
         End If
 
 ' Normal flow also falls into this label, with Err.Number at 0, so nothing happens. After an
-' error, a message is shown and a line is appended to Error.log in the startup folder.
+' error, a message is shown, a line is appended to Error.log in the startup folder and the paging
+' fields are reset, so that the next print starts at row 0, page 1.
 ErrorHandler:
         If Err.Number <> 0 Then
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
@@ -518,6 +519,8 @@ ErrorHandler:
             System.IO.File.AppendAllText(NomeFile, DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " " & "Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - " & "Error Number: " & Err.Number & " " & "Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
             If Rs IsNot Nothing AndAlso Not Rs.IsClosed Then Rs.Close()
             If objConnection.State = ConnectionState.Open Then objConnection.Close()
+            STARTC = 0 : ENDC = 0 : NumPagParziale = 1 : NumeroRighe = DataGridView1.Rows.Count
+            NumPagine = Int(1 + (DataGridView1.Rows.Count / 20 - 0.01)) : RIGHEfatte = 0
         Else
         End If
         Font.Dispose()
