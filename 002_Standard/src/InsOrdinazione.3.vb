@@ -522,12 +522,19 @@ Partial Public Class InsOrdinazione
 
 errPrintOrd:
         ' Err.Number is 0 when the page finished normally and fell through to this label, so
-        ' nothing is reported.
+        ' nothing is reported. After an error the paging fields are reset, so that the next print
+        ' starts at row 0, page 1.
         If Err.Number <> Nothing Then
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim sTestoErrore As String = System.Windows.Forms.Application.StartupPath & "\Error.log"
             ' Date and time parts are not zero-padded, so 9:07 is logged as "Ora:9:7".
             IO.File.AppendAllText(sTestoErrore, Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
+            STARTC = 0
+            ENDC = 0
+            NumPagParziale = 1
+            NumeroRighe = DataGridView1.Rows.Count
+            NumPagine = Int(1 + (DataGridView1.Rows.Count / 20 - 0.01))
+            RIGHEfatte = 0
         Else
 
         End If
