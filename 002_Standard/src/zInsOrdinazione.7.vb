@@ -210,7 +210,7 @@ Partial Public Class zInsOrdinazione
                 tipoCliente = "CN"
 
                 ' In immediate mode a filled TextBox20 forces "R" even when RadioButton1 is
-                ' unchecked. The typed-data branch below has no such override.
+                ' unchecked. The typed-data branch below applies the same override.
                 If Immediata = 1 And TextBox20.Text <> "" Then
                     tipoCliente = "R"
                 End If
@@ -231,9 +231,11 @@ Partial Public Class zInsOrdinazione
             querySCA3.Parameters.AddWithValue("@Intestazione", tipoCliente)
             ReaderAV = querySCA3.ExecuteScalar()
         Else
-            ' The message appears whenever the supplier's row is missing: for ID 0 (no supplier
-            ' picked) as for a picked supplier no longer in Fornitori.
-            MsgBox("I Dati del Fornitore sono stati rimossi dal DataBase!" & Chr(13) & "L'Ordinazione sarà emessa con i dati visualizzati.", MsgBoxStyle.Exclamation)
+            ' The message appears only when a supplier was picked that is no longer in Fornitori.
+            ' With ID 0 (immediate mode, or no supplier picked) the typed fields are used without it.
+            If ClienteDaUtilizzare <> 0 Then
+                MsgBox("I Dati del Fornitore sono stati rimossi dal DataBase!" & Chr(13) & "L'Ordinazione sarà emessa con i dati visualizzati.", MsgBoxStyle.Exclamation)
+            End If
 
             Dim det As Object
 
@@ -243,6 +245,9 @@ Partial Public Class zInsOrdinazione
             Else
 
                 det = "CN"
+                If Immediata = 1 And TextBox20.Text <> "" Then
+                    det = "R"
+                End If
             End If
 
             querySCA3 = New MySqlCommand("INSERT INTO ClienteOrdinazione (Fattura,RagSociale,Cognome,Nome,Via,N,CAP,Città,Piva,CF,Stato,Provincia,Intestazione) VALUES (" & UltRecordFatt & ",@RagSociale,@Cognome,@Nome,@Via,@N,@CAP,@Citta,@Piva,@CF,@Stato,@Provincia,@Intestazione)", objConnection)
@@ -299,14 +304,8 @@ Partial Public Class zInsOrdinazione
             End If
 
         Next
-        ' This is the highest ID in the whole table. It equals this order's ID only while no other
-        ' order has been inserted since.
-        querySCA = New MySqlCommand("SELECT max(ID) FROM Ordinazioni", objConnection)
-        Dim r1 As MySqlDataReader
-        r1 = querySCA.ExecuteReader
-        r1.Read()
-        PosProssimoID = CInt(r1(0))
-        r1.Close()
+        ' The Table01 row is linked to this order's ID, found above by Numero and year.
+        PosProssimoID = UltRecordFatt
         AVVISO = TextBox23.Text
         querySCA = New MySqlCommand("INSERT INTO Table01 (CampoA3,CampoA4) VALUES ('" & PosProssimoID & "',@CampoA4)", objConnection)
         querySCA.Parameters.AddWithValue("@CampoA4", AVVISO)
@@ -401,10 +400,10 @@ errHandler:
         giorni = Data3.Day
         mese = Data3.Month
         anno = Data3.Year
-        ' Rebuilding the date as d/m/y text and calling CDate needs a day-first culture.
+        ' The expected date is Data3's day, at midnight.
         ' DataConsegna and DataPrevista always receive the same value.
-        txtAscad = Principale.DataMySql(CDate(giorni & "/" & mese & "/" & anno), "D")
-        txtConsegna = Principale.DataMySql(CDate(giorni & "/" & mese & "/" & anno), "D")
+        txtAscad = Principale.DataMySql(Data3.Date, "D")
+        txtConsegna = Principale.DataMySql(Data3.Date, "D")
 
         ' A blank code stores IDMerce 0. Otherwise the ID comes from RicavaIDMerce with the code.
         If DataGridView1(2, ii).Value.ToString().TrimEnd(" "c) = "" Then
