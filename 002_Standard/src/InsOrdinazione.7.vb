@@ -159,7 +159,7 @@ Partial Public Class InsOrdinazione
             command72 = New OleDbCommand(query, objConnection)
             adapter72 = command72.ExecuteScalar
         Else
-            MsgBox("I Dati del Fornitore sono stati rimossi dal DataBase!" & Chr(13) & "L'Ordinazione sarà emessa con i dati visualizzati.", MsgBoxStyle.Exclamation)
+            If cercatipocliente <> 0 Then MsgBox("I Dati del Fornitore sono stati rimossi dal DataBase!" & Chr(13) & "L'Ordinazione sarà emessa con i dati visualizzati.", MsgBoxStyle.Exclamation)
             TextBox8.Text = TextBox8.Text.Replace("'", "''")
             TextBox3.Text = TextBox3.Text.Replace("'", "''")
             TextBox4.Text = TextBox4.Text.Replace("'", "''")
@@ -174,6 +174,7 @@ Partial Public Class InsOrdinazione
             TextBox18.Text = TextBox18.Text.Replace("'", "''")
             Dim ocn As Object = ""
             If RadioButton1.Checked Then ocn = "R" Else ocn = "CN"
+            If Immediata = 1 And TextBox20.Text <> "" Then ocn = "R"
             query = "INSERT INTO ClienteOrdinazione (Fattura,RagSociale,Cognome,Nome,Via,N,CAP,Città,Piva,CF,Stato,Provincia,Intestazione) VALUES (" & idcliente & ",'" & TextBox20.Text & "','" & TextBox19.Text & "','" & TextBox21.Text & "','" & TextBox4.Text & "','" & TextBox5.Text & "','" & TextBox7.Text & "','" & TextBox3.Text & "','" & TextBox8.Text & "','" & TextBox9.Text & "','" & TextBox18.Text & "','" & TextBox22.Text & "','" & ocn & "')"
             Dim command56 As OleDbCommand
             Dim adapter56 As OleDbDataAdapter
