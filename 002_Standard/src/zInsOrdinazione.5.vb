@@ -180,7 +180,7 @@ ERRORE:
             decimale = ",00"
         End If
         ' Multiplying by 1 makes the text numeric. Empty or non-numeric text raises an error and
-        ' goes to the handler.
+        ' goes to the handler, which takes the unfinished line off the grid again.
         DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value = (1 * TextBox14.Text) & decimale
         'totale riga
         DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(5).Value =
@@ -222,6 +222,7 @@ ERRORE:
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             'scrivo un file di log
             System.IO.File.AppendAllText(Application.StartupPath & "\Error.log", Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
+            DataGridView1.Rows.RemoveAt(DataGridView1.Rows.Count - 1)
         End If
     End Sub
 
