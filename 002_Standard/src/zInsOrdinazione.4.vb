@@ -349,7 +349,10 @@ Err_Handler:
         Else
             Button6.Enabled = False
         End If
+        Dim righe As Integer = DataGridView1.Rows.Count
         inserisciriga()
+        ' A line that inserisciriga could not finish is gone again, and the totals stay as they are.
+        If DataGridView1.Rows.Count = righe Then Exit Sub
         aggiornatotali()
         sistemadecimali()
         Button10.Visible = False
