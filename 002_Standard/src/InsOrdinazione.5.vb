@@ -136,8 +136,8 @@ errorHandler:
             vv = ""
         Else : vv = ",00"
         End If
-        ' CDbl raises an error on an empty discount, so the field must hold at least "0". The row
-        ' added above stays in the grid.
+        ' CDbl raises an error on an empty discount, so the field must hold at least "0". The
+        ' handler takes the row added above off the grid again.
         DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value = (CDbl(TextBox14.Text) * 1) & vv
         ' 5 = 1*4 (QTA * PUnit)
         DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(5).Value = CDbl(DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(1).Value) * CDbl(DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(4).Value)
@@ -173,6 +173,7 @@ errorHandler:
             MsgBox("Unexpected error" & CStr(Err.Number) & " in Form " & Me.Name.ToString & vbCrLf & _
                  "Contattare il Fornitore del Software per segnalare l'errore.")
             My.Computer.FileSystem.WriteAllText(Application.StartupPath & "\Error.log", DateTime.Now.Day.ToString + "/" + DateTime.Now.Month.ToString + "/" + DateTime.Now.Year.ToString + " Ora:" + CStr(DateTime.Now.Hour) + ":" + CStr(DateTime.Now.Minute) + " - Error Number: " + CStr(Err.Number) + " Line:" + CStr(Erl) + " in Form " + Me.Name.ToString + " - Descrizione Tecnica: " + Err.Description + vbCrLf, True)
+            DataGridView1.Rows.RemoveAt(DataGridView1.Rows.Count - 1)
 
         End If
     End Sub
