@@ -421,8 +421,11 @@ errore:
         End If
 
         ' sistemadecimali below reads the last grid row, so the row has to be inserted before it
-        ' runs.
+        ' runs. A row that inserisciriga could not finish is gone again, and the totals stay as
+        ' they are.
+        Dim righe As Integer = DataGridView1.Rows.Count
         inserisciriga()
+        If DataGridView1.Rows.Count = righe Then Exit Sub
 
         aggiornatotali()
 
