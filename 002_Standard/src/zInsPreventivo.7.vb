@@ -7,9 +7,10 @@ Partial Public Class zInsPreventivo
 
     Friend WithEvents TextBox23 As System.Windows.Forms.TextBox
 
-    Private Sub emettifattura()
+    Private Function emettifattura() As Boolean
         ' Any runtime error jumps to L0 and skips the remaining steps. Rows inserted before the
-        ' error stay in the database, since nothing here wraps them in a transaction.
+        ' error stay in the database, since nothing here wraps them in a transaction. True once
+        ' all is saved; False after an error, which has been shown and logged.
         On Error GoTo L0
         Dim Numero1 As Integer
         Dim nome As String
@@ -280,21 +281,9 @@ Partial Public Class zInsPreventivo
         Next
 
 
-        Dim maxNum As Integer
-        Dim SQL1a As String
-        ' The highest ID equals Numero1 only while no other insert into Preventivi has happened
-        ' since this one. The notes row is keyed by this value.
-        SQL1a = "SELECT max(ID) FROM Preventivi"
-        Dim cmd1a As New MySqlCommand(SQL1a, objConnection)
-        Dim dr1a As MySqlDataReader = cmd1a.ExecuteReader
-
-        dr1a.Read()
-        maxNum = dr1a(0)
-        dr1a.Close()
-
         Dim note As String
         note = TextBox23.Text
-        Dim SQL2 As String = "INSERT INTO Table01 (CampoA5,CampoA6) VALUES ('" & maxNum & "',@CampoA6)"
+        Dim SQL2 As String = "INSERT INTO Table01 (CampoA5,CampoA6) VALUES ('" & Numero1 & "',@CampoA6)"
         Dim cmd2 As New MySqlCommand(SQL2, objConnection)
         cmd2.Parameters.AddWithValue("@CampoA6", note)
         Dim da2 As MySqlDataAdapter = cmd2.ExecuteScalar
@@ -335,6 +324,7 @@ Partial Public Class zInsPreventivo
         End If
         ' The reset is skipped when an error jumps to L0. Immediata then stays 1.
         Immediata = 0
+        emettifattura = True
 
 
 ' Also reached on success, with Err.Number 0, in which case nothing is logged.
@@ -348,8 +338,8 @@ L0:     If Err.Number <> 0 Then
         Else
         End If
 
-        Exit Sub
-    End Sub
+        Exit Function
+    End Function
     Private Sub TextBox15_KeyPress(sender As System.Object, e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox15.KeyPress
         ' Allows digits, backspace (8) and comma (44). More than one comma can be typed, and
         ' pasted text is not filtered here.
@@ -398,11 +388,7 @@ L0:     If Err.Number <> 0 Then
         ' method.
         If DataGridView1.RowCount > 0 And (TextBox20.Text <> "" Or TextBox19.Text <> "" And TextBox21.Text <> "") And ComboBox4.Text <> "" Then
 
-            ' On an error emettifattura logs it and returns normally, so the success message,
-            ' printing and clearing below still run even when the save stopped partway.
-            emettifattura()
-
-
+            If Not emettifattura() Then Exit Sub
             MsgBox("Preventivo emesso")
             Me.richiedistampa()
             Me.cancellatutto()
