@@ -153,7 +153,7 @@ ControllaErrori:
 
         ' After issuing and printing, the form is reset, and the customer list and number are
         ' reloaded for the next quote.
-        emettifattura()
+        If Not emettifattura() Then Exit Sub
 
         MsgBox("Preventivo emesso")
 
