@@ -663,6 +663,7 @@ L0:
         Else
             ' No actions defined regarding this error
         End If
+        Fontx1.Dispose() : Fontx2.Dispose() : Fontx3.Dispose() : Fontx4.Dispose() : Fontx5.Dispose() : Fontx6.Dispose()
 
     End Sub
 
