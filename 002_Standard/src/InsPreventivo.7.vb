@@ -5,8 +5,9 @@ Imports System.Data.OleDb
 Partial Public Class InsPreventivo
     Inherits Form
 
-    ' Emette il Preventivo ed inserisce i dati nel Database
-    Private Sub emettifattura()
+    ' Emette il Preventivo ed inserisce i dati nel Database. True once all is saved; False after an
+    ' error, which has been shown and logged.
+    Private Function emettifattura() As Boolean
         On Error GoTo Error_Handler
         Dim NUMERO1 As String
         Dim PREZU As Double
@@ -27,18 +28,15 @@ Partial Public Class InsPreventivo
         Dim comand4 As OleDbCommand
         Dim comand5 As OleDbCommand
         Dim comand6 As OleDbCommand
-        Dim comand7 As OleDbCommand
         Dim comand8 As OleDbCommand
         Dim daa As OleDbDataAdapter
         Dim reader As OleDbDataReader
         Dim rea As OleDbCommand
-        Dim req As OleDbDataReader
         Dim esito As OleDbDataAdapter
         Dim NRF As String
         Dim FATTV As Integer
         Dim NDTU As OleDbDataAdapter
         Dim ssql As String
-        Dim FATTURATO As Integer
         Dim contare As Object
         Dim NOMEINT As String
         Dim comando As OleDbCommand
@@ -299,13 +297,6 @@ Partial Public Class InsPreventivo
 
         ' Inserisce i Dettagli del Pagamento
 
-        ssql = "SELECT max(ID) FROM Preventivi"
-        comand7 = New OleDbCommand(ssql, objConnection)
-        req = comand7.ExecuteReader()
-
-        req.Read()
-        FATTURATO = req(0)
-        req.Close()
         Dim RIGAcontenuto3 As OleDbCommand
         Dim PAGAM As OleDbDataAdapter
         Dim UTIL1 As String
@@ -313,7 +304,7 @@ Partial Public Class InsPreventivo
 
         UTIL1 = UTIL1.ToString.Replace("'", "''")
 
-        ssql = "INSERT INTO Table01 (CampoA5,CampoA6) VALUES ('" & FATTURATO & "','" & UTIL1 & "')"
+        ssql = "INSERT INTO Table01 (CampoA5,CampoA6) VALUES ('" & FATTV & "','" & UTIL1 & "')"
         RIGAcontenuto3 = New OleDbCommand(ssql, objConnection)
         PAGAM = RIGAcontenuto3.ExecuteScalar()
         Dim TERMINI As String
@@ -349,6 +340,7 @@ Partial Public Class InsPreventivo
         End If
 
         Immediata = 0
+        emettifattura = True
 
 Error_Handler:
         If Err.Number <> 0 Then
@@ -363,7 +355,7 @@ Error_Handler:
         Else
 
         End If
-    End Sub
+    End Function
 
     Private Sub InsFattura_Shown(sender As Object, e As EventArgs) Handles Me.Shown
         controlloDS()
@@ -418,7 +410,7 @@ Error_Handler:
     Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click
         Immediata = 1
         If DataGridView1.RowCount > 0 And (TextBox20.Text <> "" Or TextBox19.Text <> "" And TextBox21.Text <> "") And ComboBox4.Text <> "" Then
-            Call emettifattura()
+            If Not emettifattura() Then Exit Sub
             Call MsgBox("Preventivo emesso")
             Call richiedistampa()
             Call cancellatutto()
