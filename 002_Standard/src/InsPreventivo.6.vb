@@ -116,7 +116,7 @@ MyErrorHandler:
     End Sub
 
     Private Sub Button6_Click(sender As System.Object, e As System.EventArgs) Handles Button6.Click
-        emettifattura()
+        If Not emettifattura() Then Exit Sub
         MsgBox("Preventivo emesso")
         richiedistampa()
         ' Clearing comes only after the quote is issued and printing is requested.
