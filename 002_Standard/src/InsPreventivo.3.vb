@@ -584,6 +584,7 @@ L0:
         Else
             ' No error, so nothing to see here
         End If
+        FontTesto8.Dispose() : FontTesto10.Dispose() : FontTesto11.Dispose() : FontTesto14.Dispose() : FontTesto16B.Dispose() : FontTesto8B.Dispose()
 
     End Sub
 
