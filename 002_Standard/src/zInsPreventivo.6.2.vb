@@ -7,9 +7,9 @@ Partial Public Class zInsPreventivo
     ''' Writes one quote across several tables in a fixed order: header, letterhead, VAT, customer,
     ''' item lines, note, log. Every later insert is keyed on the header ID read back at the start.
     ''' Each statement runs on its own with no transaction, so earlier rows stay written if a later
-    ''' one fails.
+    ''' one fails. True once all is saved; False after an error, which has been shown and logged.
     ''' </summary>
-    Private Sub emettifattura()
+    Private Function emettifattura() As Boolean
         On Error GoTo Err
         Dim Eseguito As String
         Dim Rag2 As String
@@ -273,18 +273,9 @@ Partial Public Class zInsPreventivo
 
         'TABELLA ESTERNA
         'TABELLA ESTERNA
-        Dim IDFatt As Integer
-        ' The note is tied to the highest ID in Preventivi. That matches FatturaInt only if no
-        ' other quote was inserted in between.
-        Eseguito = "SELECT max(ID) FROM Preventivi"
-        Dim ControllaFattura3 As New MySqlCommand(Eseguito, objConnection)
-        myReader = ControllaFattura3.ExecuteReader()
-        myReader.Read()
-        IDFatt = myReader(0)
-        myReader.Close()
         Dim bodyT As String
         bodyT = TextBox23.Text
-        Eseguito = "INSERT INTO Table01 (CampoA5,CampoA6) VALUES ('" & IDFatt & "',@CampoA6)"
+        Eseguito = "INSERT INTO Table01 (CampoA5,CampoA6) VALUES ('" & FatturaInt & "',@CampoA6)"
         Dim zero2 As New MySqlCommand(Eseguito, objConnection)
         zero2.Parameters.AddWithValue("@CampoA6", bodyT)
         Dim DataAdapter4 As MySqlDataAdapter
@@ -319,12 +310,13 @@ Partial Public Class zInsPreventivo
         ' Reset only on the success path. After an error, Immediata keeps its value until
         ' Button2_Click sets it again.
         Immediata = 0
+        emettifattura = True
         If Err.Number Then
             MsgBox("Unexpected error" + Err.Number.ToString + " in Form " + Me.Name.ToString + vbNewLine & _
             "Contattare il Fornitore del Software per segnalare l'errore.")
             System.IO.File.AppendAllText(Application.StartupPath & "\Error.log", Now.Day.ToString + "/" + Now.Month.ToString + "/" + Now.Year.ToString + " Ora:" & Now.Hour & ":" + DateTime.Now.Minute.ToString + " - Error Number: " + Err.Number.ToString + " Line:" & Err.Erl & " in Form " + Me.Name.ToString + " - Descrizione Tecnica: " + Err.Description + vbNewLine)
         End If
-        Exit Sub
+        Exit Function
 ' Any runtime error lands here: it shows a message and appends a line to Error.log in the program
 ' folder. Nothing after the failing statement runs.
 Err:    'This is where you would put code to handle a possible error 
@@ -334,7 +326,7 @@ Err:    'This is where you would put code to handle a possible error
             "Contattare il Fornitore del Software per segnalare l'errore.")
             System.IO.File.AppendAllText(Application.StartupPath & "\Error.log", Now.Day.ToString + "/" + Now.Month.ToString + "/" + Now.Year.ToString + " Ora:" & Now.Hour & ":" + DateTime.Now.Minute.ToString + " - Error Number: " + Err.Number.ToString + " Line:" & Err.Erl & " in Form " + Me.Name.ToString + " - Descrizione Tecnica: " + Err.Description + vbNewLine)
         End If
-    End Sub
+    End Function
 
 #End Region
 
@@ -391,9 +383,7 @@ Err:    'This is where you would put code to handle a possible error
         ' either TextBox20 filled or both TextBox19 and TextBox21 filled. For example, TextBox19
         ' filled with TextBox20 and TextBox21 empty is rejected.
         If DataGridView1.RowCount > 0 And (TextBox20.Text <> "" Or TextBox19.Text <> "" And TextBox21.Text <> "") And ComboBox4.Text <> "" Then
-            ' emettifattura traps its own errors, so the message, print request and reset below
-            ' run whether or not every insert completed.
-            emettifattura()
+            If Not emettifattura() Then Exit Sub
             MsgBox("Preventivo emesso")
             richiedistampa()
             cancellatutto()
