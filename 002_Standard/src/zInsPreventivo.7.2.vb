@@ -342,7 +342,6 @@ Partial Public Class zInsPreventivo
             'fase 6.1 Si determina la realizzazione del dato con IVA 
             Double.TryParse(TextBox12.Text, Prezzounitario)
             Dim prezzotot As Double = Math.Round(Prezzounitario, 3, MidpointRounding.AwayFromZero)
-            prezzotot = (prezzotot).ToString & tempo
             'fase 6.2 calcolo del nuovo TOTALE SCONTATO CON IVA in senso reverso
             DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(8).Value = Math.Round(Math.Round(prezzotot + ((DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(4).Value) * ((DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(6).Value) / 100)) - (DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value), 2, MidpointRounding.AwayFromZero) * (DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(1).Value), 2, MidpointRounding.AwayFromZero)
             'FINE OK
