@@ -5,12 +5,20 @@ Imports MySql.Data.MySqlClient
 Partial Public Class zInsRicevutaFiscale
     Inherits System.Windows.Forms.Form
 
+    Private Sub annullaTransazione(ByVal trans As MySqlTransaction)
+        If trans Is Nothing Then Exit Sub
+        Try
+            trans.Rollback()
+        Catch
+        End Try
+    End Sub
+
     ''' <summary>
     ''' Saves one receipt and its linked rows without checks and without asking to print. Any
-    ''' runtime error jumps to erroreemettifattura. Rows already inserted before the error stay
-    ''' in the database, since no transaction wraps the inserts.
+    ''' runtime error jumps to erroreemettifattura. The inserts run in one transaction, which is
+    ''' rolled back when an error occurs.
     ''' </summary>
-    Private Sub emettifattura()
+    Private Function emettifattura() As Boolean
         'emette e registra la fattura senza i controlli e senza chiedere la stampa Immediata
         On Error GoTo erroreemettifattura
 
@@ -25,6 +33,7 @@ Partial Public Class zInsRicevutaFiscale
         Dim ky9 As MySqlDataReader
 
         Dim ky11 As MySqlCommand
+        Dim trans As MySqlTransaction = Nothing
 
         Dim NnPRtn As String
 
@@ -59,6 +68,7 @@ Partial Public Class zInsRicevutaFiscale
             objConnection.Open()
         End If
         ky7.Connection = objConnection
+        trans = objConnection.BeginTransaction()
 
         Dim nfatt As Integer = TextBox1.Text
 
@@ -229,9 +239,9 @@ Partial Public Class zInsRicevutaFiscale
             idRDR14 = Nothing
 
         Else
-            ' lc1 is 0 whenever Immediata is 1, so this warning appears in that case. The
-            ' typed form fields are then saved instead of registry data.
-            If lc1 = 0 Then MsgBox("I Dati del Cliente sono stati rimossi dal DataBase!" & Chr(13) & "La Ricevuta Fiscale sarà emessa con i dati visualizzati.", MsgBoxStyle.Exclamation)
+            ' lc1 is 0 whenever Immediata is 1, so this warning appears only for a picked
+            ' customer no longer in the registry. The typed form fields are then saved instead of registry data.
+            If lc1 <> 0 Then MsgBox("I Dati del Cliente sono stati rimossi dal DataBase!" & Chr(13) & "La Ricevuta Fiscale sarà emessa con i dati visualizzati.", MsgBoxStyle.Exclamation)
 
             Dim inta As String = ""
             If RadioButton1.Checked Then inta = "R" Else inta = "CN"
@@ -272,7 +282,7 @@ Partial Public Class zInsRicevutaFiscale
             lcodice = DataGridView1.Rows(i).Cells(3).Value
             codice = CStr(DataGridView1.Rows(i).Cells(0).Value)
             ' ToString on an empty cell in columns 1, 4, 7 or 9 raises an error. That jumps to
-            ' the handler, and the rows written so far are kept.
+            ' the handler, and the rows written so far are rolled back.
             prezzostamp = DataGridView1.Rows(i).Cells(1).Value.ToString().Replace(",", ".")
             id = CStr(DataGridView1.Rows(i).Cells(2).Value)
             prezzo = DataGridView1.Rows(i).Cells(4).Value.ToString().Replace(",", ".")
@@ -302,14 +312,8 @@ Partial Public Class zInsRicevutaFiscale
             idRDR5 = Nothing
         Next
 
-        ' Table01 and Table03RF are keyed by the highest ID in RicevuteFiscali rather than by
-        ' nfatt. The two agree while this receipt is the latest row.
-        sqlSt = "SELECT max(ID) FROM RicevuteFiscali"
-        Dim idtmax As MySqlCommand = New MySqlCommand(sqlSt, objConnection)
-        Dim idtmaxa As MySqlDataReader = idtmax.ExecuteReader
-        idtmaxa.Read()
-        Dim idtmaxDR As Integer = idtmaxa.Item(0)
-        idtmaxa.Close()
+        ' Table01 and Table03RF are keyed by nfatt, the ID of the receipt just inserted.
+        Dim idtmaxDR As Integer = nfatt
 
         Dim idQF As String = TextBox23.Text
 
@@ -376,6 +380,7 @@ Partial Public Class zInsRicevutaFiscale
         Dim idRDROp As MySqlDataAdapter
         idRDROp = icmdC14.ExecuteScalar()
         idRDROp = Nothing
+        trans.Commit()
 
         If objConnection.State = ConnectionState.Open Then
             objConnection.Close()
@@ -386,16 +391,19 @@ Partial Public Class zInsRicevutaFiscale
         ' Immediata is reset only on the normal path. An error jumps past this line and leaves
         ' it at 1.
         Immediata = 0
+        emettifattura = True
 ' Err.Number is 0 when the normal path falls through to this label, so nothing is reported then.
 erroreemettifattura:
         If Err.Number <> 0 Then
-            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString() & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim filePath As String = Application.StartupPath & "\Error.log"
             File.AppendAllText(filePath, Date.Now.Day.ToString() & "/" & Date.Now.Month.ToString() & "/" & Date.Now.Year.ToString() & " Ora:" & Now.Hour & ":" & Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
+            ' Err is reported first: the Catch in annullaTransazione clears it.
+            annullaTransazione(trans)
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
         End If
 
-    End Sub
+    End Function
 
     Private Sub TextBox15_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox15.KeyPress
         ' Only digits, backspace (8) and comma (44) get through. The comma is the decimal
@@ -444,9 +452,9 @@ erroreemettifattura:
         ' Emitting needs at least one grid row, a company name or both surname and name, and a
         ' payment method.
         If ((DataGridView1.RowCount > 0) And ((Not (TextBox20.Text = "")) Or ((Not (TextBox19.Text = "")) And Not (TextBox21.Text = ""))) And Not (ComboBox4.Text = "")) Then
-            ' emettifattura handles its own errors, so the message, print request and form
-            ' reset below run even after a failed save.
-            emettifattura()
+            ' emettifattura handles its own errors. After a failed save the message, print
+            ' request and form reset below are skipped.
+            If Not emettifattura() Then Exit Sub
             MsgBox("Rivevuta Fiscale emessa")
             richiedistampa()
             cancellatutto()
