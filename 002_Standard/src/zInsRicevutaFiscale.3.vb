@@ -87,7 +87,9 @@ Partial Public Class zInsRicevutaFiscale
         Dim NomeLogo As String = rs.Item(10)
         Dim cadenaACrt As String
         If File.Exists(NomeLogo) Then
-            e.Graphics.DrawImage(Bitmap.FromFile(NomeLogo), 40, 10, 200, 100)
+            Using logo As System.Drawing.Image = Bitmap.FromFile(NomeLogo)
+                e.Graphics.DrawImage(logo, 40, 10, 200, 100)
+            End Using
             cadenaACrt = rs.Item(1).ToString
             e.Graphics.DrawString(cadenaACrt, FontLogo, Brushes.Black, 40, 111)
             cadenaACrt = rs.Item(2).ToString & "   N° " & rs.Item(3).ToString
@@ -558,7 +560,7 @@ Partial Public Class zInsRicevutaFiscale
             End If
 
             ' The same three texts are turned into numbers by "* 1" in the imposta sum above. An
-            ' empty or non-numeric discount box raises an error there and jumps to L0 before any
+            ' empty box counts as zero; a non-numeric one raises an error there and jumps to L0 before any
             ' discount is drawn.
             e.Graphics.DrawString(TextBox15.Text & SpazioStr, Font10, Brushes.Black, 100, 1200 - 360)
             If UBound(Split(TextBox16.Text, ",")) = 1 Then
@@ -616,7 +618,7 @@ Partial Public Class zInsRicevutaFiscale
             NumPagParziale = NumPagParziale + 1
         End If
         ' This is reached only when no error occurred. A jump to L0 skips the page bookkeeping
-        ' above and this close.
+        ' above; L0 closes the reader and the connection.
         If objConnection.State = ConnectionState.Open Then
             objConnection.Close()
         End If
@@ -626,9 +628,17 @@ L0:
         ' Err.Number is non-zero only after a jump to L0. The line goes to Error.log in the
         ' program folder, with the date and time written without zero padding.
         If Err.Number <> 0 Then
+            If rs IsNot Nothing AndAlso Not rs.IsClosed Then rs.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbNewLine & "Contattare il Fornitore del Software per segnalare l'errore.")
             File.AppendAllText(Application.StartupPath & "\Error.log", Date.Now.Day.ToString + "/" + Date.Now.Month.ToString + "/" + Date.Now.Year.ToString + " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbNewLine)
         End If
+        Font8.Dispose()
+        Font10.Dispose()
+        Font11.Dispose()
+        FontTesto.Dispose()
+        FontStampati.Dispose()
+        FontLogo.Dispose()
 
     End Sub
 
