@@ -52,7 +52,9 @@ Partial Public Class zInsRicevutaFiscale
         ' With a logo, the company lines go below it in small type from y 111. Without one, they
         ' fill the top in bold from y 20.
         If IO.File.Exists(NomeLogo) = True Then
-            e.Graphics.DrawImage(Bitmap.FromFile(NomeLogo), 40, 10, 200, 100) 'LOGO
+            Using imgLogo As Image = Bitmap.FromFile(NomeLogo)
+                e.Graphics.DrawImage(imgLogo, 40, 10, 200, 100) 'LOGO
+            End Using
             text = rdrDat2(1).ToString
             e.Graphics.DrawString(text, fontS, Brushes.Black, 40, 111) 'nome
             text = rdrDat2(2).ToString + "   N° " + rdrDat2(3).ToString
@@ -563,6 +565,14 @@ Errore:
                                   " - Descrizione Tecnica: " & Err.Description & vbNewLine)
         Else
         End If
+        If rdrDat2 IsNot Nothing AndAlso Not rdrDat2.IsClosed Then rdrDat2.Close()
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
+        font1.Dispose()
+        font.Dispose()
+        font2B.Dispose()
+        font2.Dispose()
+        fontNumbers.Dispose()
+        fontS.Dispose()
 
     End Sub
 End Class
