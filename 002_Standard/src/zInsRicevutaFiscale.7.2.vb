@@ -340,7 +340,6 @@ Partial Public Class zInsRicevutaFiscale
         Else
             Double.TryParse(TextBox12.Text, prezzoprovv)
             prezzoprovv = Math.Round(prezzoprovv, 3, MidpointRounding.AwayFromZero)
-            prezzoprovv = CDbl(prezzoprovv.ToString & vir)
             ' Without a discount, the gross unit price is rounded to cents before it is
             ' multiplied. Example: cell 9 = 8.197 at 22% gives 8.197 + 1.803 = 10.00 per unit, and
             ' 30.00 for quantity 3.
