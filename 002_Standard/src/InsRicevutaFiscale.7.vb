@@ -7,7 +7,8 @@ Partial Public Class InsRicevutaFiscale
 
 #Region " Procedura di Emissione Fatture "
 
-    Private Sub emettifattura()
+
+    Private Function emettifattura() As Boolean
 
         On Error GoTo errorHandler
 
@@ -53,6 +54,8 @@ Partial Public Class InsRicevutaFiscale
             Call objConnection.Open()
         End If
         comando0.Connection = objConnection
+        ' Closing the connection in errorHandler rolls back what this transaction wrote.
+        Dim trans As OleDbTransaction = objConnection.BeginTransaction()
 
         'Registrazione
         ID = TextBox1.Text
@@ -67,7 +70,7 @@ Partial Public Class InsRicevutaFiscale
 
         Dim cmd As New OleDbCommand("INSERT INTO RicevuteFiscali " & _
                                     "(Numero,Giorno,Mese,Anno,Pagamento,ST,SIN,SIM,ARTIVA) " & _
-                                    "VALUES (?," & Giorno & "," & Mese & "," & Anno & ",?,?,?,?,?)", objConnection)
+                                    "VALUES (?," & Giorno & "," & Mese & "," & Anno & ",?,?,?,?,?)", objConnection, trans)
         cmd.Parameters.AddWithValue("?", ID)
         cmd.Parameters.AddWithValue("?", pagamento)
         cmd.Parameters.AddWithValue("?", TextBox15.Text)
@@ -78,7 +81,7 @@ Partial Public Class InsRicevutaFiscale
         Dim dtr As OleDbDataAdapter = cmd.ExecuteScalar
 
         'L'ID della registrazione appena generata.
-        Dim comandoID As New OleDbCommand("SELECT ID FROM RicevuteFiscali WHERE Numero=? AND Anno=" & Anno & "", objConnection)
+        Dim comandoID As New OleDbCommand("SELECT ID FROM RicevuteFiscali WHERE Numero=? AND Anno=" & Anno & "", objConnection, trans)
         comandoID.Parameters.AddWithValue("?", ID)
         Dim dtrID As OleDbDataReader = comandoID.ExecuteReader()
 
@@ -87,14 +90,14 @@ Partial Public Class InsRicevutaFiscale
         dtrID.Close()
 
         'CONTROLLO LE CARATTERISTICHE 
-        Dim cmCaratt As New OleDbCommand("SELECT count(*) FROM DatiFatture", objConnection)
+        Dim cmCaratt As New OleDbCommand("SELECT count(*) FROM DatiFatture", objConnection, trans)
         Dim dtrCaratt As OleDbDataReader = cmCaratt.ExecuteReader()
         dtrCaratt.Read()
         Dim Caratt = dtrCaratt.Item(0)
         dtrCaratt.Close()
 
         If Caratt = 1 Then
-            Dim cmtCaratt As New OleDbCommand("SELECT * FROM DatiFatture", objConnection)
+            Dim cmtCaratt As New OleDbCommand("SELECT * FROM DatiFatture", objConnection, trans)
             dtRCaratt = cmtCaratt.ExecuteReader()
 
             dtRCaratt.Read()
@@ -126,7 +129,7 @@ Partial Public Class InsRicevutaFiscale
         'Richiamo Principale
         Dim cmdIVA As New OleDbCommand("INSERT INTO IvaRicFisc " & _
                                     "(IDFattura,IVA1,IVA2,IVA3,IVA4) VALUES " & _
-                                    "(" & ID & ",?,?,?,?)", objConnection)
+                                    "(" & ID & ",?,?,?,?)", objConnection, trans)
         cmdIVA.Parameters.AddWithValue("?", Decimal.Parse(Standard.Principale.IVA1.Text, CultureInfo.InvariantCulture))
         cmdIVA.Parameters.AddWithValue("?", Decimal.Parse(Standard.Principale.IVA2.Text, CultureInfo.InvariantCulture))
         cmdIVA.Parameters.AddWithValue("?", Decimal.Parse(Standard.Principale.IVA3.Text, CultureInfo.InvariantCulture))
@@ -136,7 +139,7 @@ Partial Public Class InsRicevutaFiscale
 
         'Inserimento Dati Fattura
         Dim CmdFatt As New OleDbCommand("INSERT INTO IntestazioneRicevutaFiscale(Fattura,Nome,Via,N,CAP,Citta,Stato,Piva,CF,Reg,Logo) " & _
-                                        "VALUES (" & ID & ",'" & Ragione & "','" & Indirizzo & "','" & NumCaratt & "','" & CapCaratt & "','" & Cittaà & "','" & StatoCaratt & "','" & PIVACaratt & "','" & CodiceFiscale & "','" & RegistroCaratt & "','" & LogoCaratt & "')", objConnection)
+                                        "VALUES (" & ID & ",'" & Ragione & "','" & Indirizzo & "','" & NumCaratt & "','" & CapCaratt & "','" & Cittaà & "','" & StatoCaratt & "','" & PIVACaratt & "','" & CodiceFiscale & "','" & RegistroCaratt & "','" & LogoCaratt & "')", objConnection, trans)
 
         Dim dtrfatt As OleDbDataAdapter = CmdFatt.ExecuteScalar
 
@@ -149,11 +152,11 @@ Partial Public Class InsRicevutaFiscale
         Else
             ClienteID = 0
         End If
-        Dim cmd00 As New OleDbCommand("SELECT count(*) FROM Anagrafica WHERE ID=" & ClienteID & "", objConnection)
+        Dim cmd00 As New OleDbCommand("SELECT count(*) FROM Anagrafica WHERE ID=" & ClienteID & "", objConnection, trans)
         Dim dtr00 As OleDbDataReader = cmd00.ExecuteReader()
         dtr00.Read()
         If dtr00.Item(0) = 1 Then
-            Dim cmt As New OleDbCommand("SELECT * FROM Anagrafica WHERE ID=" & ClienteID & "", objConnection)
+            Dim cmt As New OleDbCommand("SELECT * FROM Anagrafica WHERE ID=" & ClienteID & "", objConnection, trans)
             Dim dtRAna As OleDbDataReader = cmt.ExecuteReader()
 
             dtRAna.Read()
@@ -194,7 +197,7 @@ Partial Public Class InsRicevutaFiscale
             'Dati fatturazione cliente
             Codice = "INSERT INTO ClienteRicevutaFiscale (Fattura,RagSociale,Cognome,Nome,Via,N,CAP,Città,Piva,CF,Stato,Provincia,Intestazione) " & _
                     "VALUES (" & ID & ",'" & ConiugeNome & "','" & Cognome & "','" & Nome & "','" & Piva & "','" & Via & "','" & NumCiv & "','" & Cap & "','" & Stat & "','" & CodFis & "','" & Città & "','" & Provincia & "','" & Intestaz & "')"
-            Dim cmdF As New OleDbCommand(Codice, objConnection)
+            Dim cmdF As New OleDbCommand(Codice, objConnection, trans)
 
             Dim dtrCliFatt As OleDbDataAdapter = cmdF.ExecuteScalar
 
@@ -225,7 +228,7 @@ Partial Public Class InsRicevutaFiscale
             'Dati fatturazione cliente
             Codice = "INSERT INTO ClienteRicevutaFiscale (Fattura,RagSociale,Cognome,Nome,Via,N,CAP,Città,Piva,CF,Stato,Provincia,Intestazione) " & _
                     "VALUES (" & ID & ",'" & TextBox20.Text & "','" & TextBox19.Text & "','" & TextBox21.Text & "','" & TextBox4.Text & "','" & TextBox5.Text & "','" & TextBox7.Text & "','" & TextBox3.Text & "','" & TextBox8.Text & "','" & TextBox9.Text & "','" & TextBox18.Text & "','" & TextBox22.Text & "','" & Intestaz & "')"
-            Dim cmdF As New OleDbCommand(Codice, objConnection)
+            Dim cmdF As New OleDbCommand(Codice, objConnection, trans)
 
 
             Dim dtrCliFatt As OleDbDataAdapter = cmdF.ExecuteScalar
@@ -273,7 +276,7 @@ Partial Public Class InsRicevutaFiscale
             Dim Contenuto As String
             Contenuto = "INSERT INTO ContenutoRicevutaFiscale (Fattura,Descrizione,Un,Quantità,PrezzoUni,AliquotaIVA,Sconto,CODICE,Prez3) " & _
                     "VALUES (" & ID & ",?,?,?,?,?,?,?,?)"
-            Dim cmd2 As New OleDbCommand(Contenuto, objConnection)
+            Dim cmd2 As New OleDbCommand(Contenuto, objConnection, trans)
             cmd2.Parameters.AddWithValue("?", If(Descrizione, ""))
             cmd2.Parameters.AddWithValue("?", If(Codcons, ""))
             cmd2.Parameters.AddWithValue("?", If(QU, ""))
@@ -288,17 +291,13 @@ Partial Public Class InsRicevutaFiscale
         Next
         'FINE Inserimenti dati contenuto fattura
 
-        'Incremento contatore delle fatture .Prelevo l'ultimo ID.
-        Dim cmd4 As New OleDbCommand("SELECT max(ID) FROM RicevuteFiscali", objConnection)
-        Dim dtrID2 As OleDbDataReader = cmd4.ExecuteReader()
-        dtrID2.Read()
-        Dim IDmax As Integer = dtrID2.Item(0)
-        dtrID2.Close()
+        'Table01 e Table03RF prendono l'ID della ricevuta appena inserita.
+        Dim IDmax As Integer = ID
 
         Dim TitoloRT As String = TextBox23.Text
         TitoloRT = TitoloRT.ToString.Replace("'", "''")
 
-        Dim cmd5 As New OleDbCommand("INSERT INTO Table01 (CampoA7,CampoA8) VALUES ('" & IDmax & "','" & TitoloRT & "')", objConnection)
+        Dim cmd5 As New OleDbCommand("INSERT INTO Table01 (CampoA7,CampoA8) VALUES ('" & IDmax & "','" & TitoloRT & "')", objConnection, trans)
         Dim dtrID3 As OleDbDataAdapter = cmd5.ExecuteScalar
 
 
@@ -316,16 +315,16 @@ Partial Public Class InsRicevutaFiscale
             TextBox13.Text = TextBox13.Text.Replace("''", "'")
 
 
-            Dim cmdArtS As New OleDbCommand("INSERT INTO Table03RF (Codice,CampoA1,Note1) VALUES ('" & IDmax.ToString & "','" & NomeArt & "','" & IDArt & "')", objConnection)
+            Dim cmdArtS As New OleDbCommand("INSERT INTO Table03RF (Codice,CampoA1,Note1) VALUES ('" & IDmax.ToString & "','" & NomeArt & "','" & IDArt & "')", objConnection, trans)
             Dim DTRArtS As OleDbDataAdapter = cmdArtS.ExecuteScalar()
 
-            Dim cmdARtS2 As New OleDbCommand("SELECT ID FROM Table03RF WHERE Codice='" & IDmax & "'", objConnection)
+            Dim cmdARtS2 As New OleDbCommand("SELECT ID FROM Table03RF WHERE Codice='" & IDmax & "'", objConnection, trans)
             Dim dtrARtS2 As OleDbDataReader = cmdARtS2.ExecuteReader()
             dtrARtS2.Read()
             Dim IDARTS = dtrARtS2.Item(0)
             dtrARtS2.Close()
 
-            Dim CmdArtS3 As New OleDbCommand("UPDATE RicevuteFiscali SET ARTIVA='" & IDARTS.ToString & "' WHERE ID=" & IDmax & "", objConnection)
+            Dim CmdArtS3 As New OleDbCommand("UPDATE RicevuteFiscali SET ARTIVA='" & IDARTS.ToString & "' WHERE ID=" & IDmax & "", objConnection, trans)
             Dim DtrARtS3 As OleDbDataAdapter = CmdArtS3.ExecuteScalar
         End If
         'END
@@ -341,10 +340,11 @@ Partial Public Class InsRicevutaFiscale
         Utente = Utente.Replace("'", "''")
 
         Dim Login As New OleDbCommand("INSERT INTO Operazioni (Data,Ora,Testo,Utente) VALUES " & _
-                                      "('" & Now.Date() & "','" & Now.Hour & ":" & Now.Minute & "',?,'" & Utente & "');", objConnection)
+                                      "('" & Now.Date() & "','" & Now.Hour & ":" & Now.Minute & "',?,'" & Utente & "');", objConnection, trans)
         Login.Parameters.AddWithValue("?", "Emessa la Ricevuta Fiscale N°" & TextBox1.Text & " del " & TextBox2.Text)
 
         Dim dtr5 As OleDbDataAdapter = Login.ExecuteScalar
+        trans.Commit()
 
         '-----------------------------------------------------------------------------------------
 
@@ -359,6 +359,7 @@ Partial Public Class InsRicevutaFiscale
         End If
 
         Immediata = 0
+        emettifattura = True
 
 errorHandler:
 
@@ -372,10 +373,10 @@ errorHandler:
             If objConnection.State = ConnectionState.Open Then
                 Call objConnection.Close()
             End If
-            Exit Sub
+            Exit Function
         End If
 
-    End Sub
+    End Function
 
 #End Region
 
