@@ -172,7 +172,7 @@ Errore:
         ' And binds tighter than Or, so this requires TextBox20, or both TextBox19 and TextBox21,
         ' plus at least one row and a ComboBox4 value.
         If (DataGridView1.RowCount > 0) And ((TextBox20.Text <> "") Or (TextBox19.Text <> "") And (TextBox21.Text <> "")) And (ComboBox4.Text <> "") Then
-            emettifattura()
+            If Not emettifattura() Then Exit Sub
             MsgBox("Rivevuta Fiscale emessa")
             ' Printing must happen before cancellatutto, which empties the rows the receipt was
             ' built from.
