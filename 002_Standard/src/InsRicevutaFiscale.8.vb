@@ -14,7 +14,7 @@ Partial Public Class InsRicevutaFiscale
         ' And binds tighter than Or, so this needs rows in the grid, a non-empty ComboBox4, and
         ' either TextBox20 or both TextBox19 and TextBox21.
         If (DataGridView1.RowCount > 0 And (TextBox20.Text <> "" Or TextBox19.Text <> "" And TextBox21.Text <> "") And ComboBox4.Text <> "") Then
-            emettifattura()
+            If Not emettifattura() Then Exit Sub
             MsgBox("Rivevuta Fiscale emessa")
             richiedistampa()
 
