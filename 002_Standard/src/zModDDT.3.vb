@@ -40,8 +40,8 @@ Partial Public Class zModDDT
         e.Graphics.DrawImage(ArcImg.PictureBox1.Image, 0, 0, 800, 1200)
 
         ' From here any error jumps to L0 and skips the rest of the page. HasMorePages stays
-        ' False, so the print job ends after this page and the paging state is not reset for the
-        ' next print.
+        ' False, so the print job ends after this page; L0 resets the paging state for the next
+        ' print.
         On Error GoTo L0
         SQL = "Select * FROM DatiDDT"
         CMD_DDT = New MySqlCommand(SQL, objConnection)
@@ -302,6 +302,7 @@ L0:
             Dim sFileName As String = Application.StartupPath & "\Error.log"
             System.IO.File.AppendAllText(sFileName,
                 Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - " & "Descrizione Tecnica: " & Err.Description & vbCrLf)
+            STARTC = 0 : ENDC = 0 : NumPagParziale = 1 : RIGHEfatte = 0
         End If
 
         If Rs_DDT IsNot Nothing AndAlso Not Rs_DDT.IsClosed Then Rs_DDT.Close()
