@@ -301,10 +301,8 @@ Gestione:
         '----------------------CONTROLLO SE IL TOTALE DELLA QUANTITà è MAGGIORE DEL IMPORTO------------------------------
         On Error Resume Next
 
-        ' Here TextBox14 is compared with TextBox12 alone, not TextBox12 times TextBox10, so a
-        ' combo change can give a different Button5 state than a text change.
         Dim impN As Double = TextBox14.Text
-        Dim tv As Double = TextBox12.Text
+        Dim tv As Double = TextBox12.Text * 1 * TextBox10.Text
         If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And Not (impN > tv) Then
             Button5.Enabled = True
         Else
@@ -318,7 +316,7 @@ Gestione:
         On Error Resume Next
 
         Dim impN As Double = TextBox14.Text
-        Dim tv As Double = TextBox12.Text
+        Dim tv As Double = TextBox12.Text * 1 * TextBox10.Text
         If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" And Not (impN > tv) Then
             Button5.Enabled = True
         Else
