@@ -329,14 +329,10 @@ Errore:
         End If
     End Sub
 
-    ''' <summary>
-    ''' Here the amount is checked against the price alone, not price times quantity. Button5 can
-    ''' therefore change again on the next text edit.
-    ''' </summary>
     Private Sub ComboBox2_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboBox2.SelectedIndexChanged
         On Error Resume Next
         Dim importo As Double = CDbl(TextBox14.Text)
-        Dim totale As Double = CDbl(TextBox12.Text)
+        Dim totale As Double = CDbl(TextBox12.Text) * 1 * CDbl(TextBox10.Text)
 
         If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" Then
             If importo <= totale Then
@@ -352,7 +348,7 @@ Errore:
     Private Sub ComboBox3_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboBox3.SelectedIndexChanged
         On Error Resume Next
         Dim importo As Double = CDbl(TextBox14.Text)
-        Dim totale As Double = CDbl(TextBox12.Text)
+        Dim totale As Double = CDbl(TextBox12.Text) * 1 * CDbl(TextBox10.Text)
 
         If TextBox10.Text <> "" And TextBox11.Text <> "" And TextBox12.Text <> "" And TextBox14.Text <> "" And ComboBox2.Text <> "" And ComboBox3.Text <> "" Then
             If importo <= totale Then
