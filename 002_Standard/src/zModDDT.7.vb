@@ -61,6 +61,7 @@ ErrorHandler:
             ' Time parts are not zero-padded, so 9:05 is logged as "9:5". The text is appended to
             ' Error.log next to the executable.
             System.IO.File.AppendAllText(file, DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
         Else
         End If
     End Sub
@@ -121,6 +122,7 @@ ErrorHandler:
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim file = Application.StartupPath & "\Error.log"
             System.IO.File.AppendAllText(file, DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
         Else
         End If
     End Sub
