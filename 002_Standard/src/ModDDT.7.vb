@@ -55,8 +55,7 @@ Partial Public Class ModDDT
         If objConnection.State = ConnectionState.Open Then objConnection.Close()
 L0:
         ' L0 is also reached on normal completion. Err.Number is 0 then, so only real errors are
-        ' shown and logged. On error the Close above is skipped and the connection may stay open,
-        ' and each routine opens it only when closed.
+        ' shown and logged. On error the Close above is skipped, so the connection is closed here.
         If Err.Number <> 0 Then
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & _
                    "Contattare il Fornitore del Software per segnalare l'errore.")
@@ -67,6 +66,7 @@ L0:
             & " Ora:" & System.DateTime.Now.Hour & ":" & System.DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " _
             & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf
             File.AppendAllText(percorso, testo)
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
         Else
             ' nessun errore
         End If
@@ -132,6 +132,7 @@ L0:
             & " Ora:" & System.DateTime.Now.Hour & ":" & System.DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " _
             & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf
             File.AppendAllText(percorso, testo)
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
         Else
             ' nessun errore
         End If
@@ -417,6 +418,7 @@ L0:
             & " Ora:" & System.DateTime.Now.Hour & ":" & System.DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " _
             & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf
             File.AppendAllText(percorso, testo)
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
         Else
             ' nessun errore
         End If
