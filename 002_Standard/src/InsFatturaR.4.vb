@@ -57,8 +57,8 @@ Partial Public Class InsFatturaR
     End Sub
 
     Private Sub MODrighe2()
-        ' Any runtime error abandons the remaining rows. Amounts already changed in the grids are
-        ' not restored.
+        ' Any runtime error abandons the remaining rows. Rows already finished keep their new
+        ' amounts; the row in progress gets its saved values back.
         On Error GoTo errDettaglio
         Dim riga As Integer
         Dim a1 As Object
@@ -74,14 +74,16 @@ Partial Public Class InsFatturaR
         Dim a11 As Object
         Dim a12 As Double
         Dim a13 As Double
+        Dim vecchi As Object() = Nothing
+        Dim sottratto As Boolean = False
 
         ' With no rows, no amounts change and only the closing error check runs.
         If DataGridView1.RowCount > 0 Then
             For riga = 0 To DataGridView1.RowCount - 1
-                ' A row is picked when its rate text lies strictly between IVA2 and IVA4. The
-                ' values are compared as text, not as numbers. An empty cell here throws and jumps
+                ' A row is picked when its rate lies strictly between IVA2 and IVA4. The
+                ' values are compared as numbers. An empty cell here throws and jumps
                 ' to errDettaglio.
-                If DataGridView1.Rows(riga).Cells(6).Value.ToString > Principale.IVA2.Text And DataGridView1.Rows(riga).Cells(6).Value.ToString < Principale.IVA4.Text Then
+                If CDbl(DataGridView1.Rows(riga).Cells(6).Value.ToString) > CDbl(Principale.IVA2.Text) And CDbl(DataGridView1.Rows(riga).Cells(6).Value.ToString) < CDbl(Principale.IVA4.Text) Then
 
                     a6 = 0
                     ' Every matched row is moved into DataGridView2 row 2, whatever rate it had
@@ -89,9 +91,12 @@ Partial Public Class InsFatturaR
                     a6 = 2
                     a8 = Principale.IVA3.Text
 
+                    vecchi = New Object() {DataGridView2.Rows(a6).Cells(0).Value, DataGridView2.Rows(a6).Cells(2).Value, DataGridView2.Rows(a6).Cells(3).Value, DataGridView3.Rows(0).Cells(0).Value, DataGridView3.Rows(0).Cells(1).Value, DataGridView1.Rows(riga).Cells(6).Value, DataGridView1.Rows(riga).Cells(8).Value}
+                    sottratto = True
+
                     ' The row's old amounts come off the rate-2 summary row and the totals before
                     ' its rate and amounts are rewritten. They are added back after the
-                    ' recalculation. If an error occurs in between, the row stays subtracted.
+                    ' recalculation. If an error occurs in between, the saved values are put back.
                     DataGridView2.Rows(a6).Cells(0).Value = Math.Round(DataGridView2.Rows(a6).Cells(0).Value - DataGridView1.Rows(riga).Cells(5).Value, 2, MidpointRounding.AwayFromZero)
                     DataGridView2.Rows(a6).Cells(2).Value = Math.Round(DataGridView2.Rows(a6).Cells(2).Value - DataGridView1.Rows(riga).Cells(7).Value, 2, MidpointRounding.AwayFromZero)
                     DataGridView2.Rows(a6).Cells(3).Value = Math.Round(DataGridView2.Rows(a6).Cells(3).Value - DataGridView1.Rows(riga).Cells(8).Value, 2, MidpointRounding.AwayFromZero)
@@ -135,6 +140,7 @@ Partial Public Class InsFatturaR
 
                     DataGridView3.Rows(0).Cells(0).Value = DataGridView3.Rows(0).Cells(0).Value + (DataGridView1.Rows(riga).Cells(7).Value * 1)
                     DataGridView3.Rows(0).Cells(1).Value = DataGridView3.Rows(0).Cells(1).Value + (DataGridView1.Rows(riga).Cells(8).Value * 1)
+                    sottratto = False
 
                     ' DueDecimali pads comma-decimal text to two decimals: "12,5" becomes "12,50", "12,"
                     ' becomes "12,00", and "12" becomes "12,00". It assumes CStr writes a comma
@@ -174,6 +180,15 @@ Partial Public Class InsFatturaR
         Exit Sub
 
 errDettaglio:
+        If sottratto Then
+            DataGridView2.Rows(a6).Cells(0).Value = vecchi(0)
+            DataGridView2.Rows(a6).Cells(2).Value = vecchi(1)
+            DataGridView2.Rows(a6).Cells(3).Value = vecchi(2)
+            DataGridView3.Rows(0).Cells(0).Value = vecchi(3)
+            DataGridView3.Rows(0).Cells(1).Value = vecchi(4)
+            DataGridView1.Rows(riga).Cells(6).Value = vecchi(5)
+            DataGridView1.Rows(riga).Cells(8).Value = vecchi(6)
+        End If
         ' Shows the error number to the user and appends one line to Error.log in the startup
         ' folder. The line holds the time, error number, form name and error description.
         If Err.Number <> 0 Then
