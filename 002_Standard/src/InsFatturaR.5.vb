@@ -16,7 +16,7 @@ Partial Public Class InsFatturaR
         Try
             If DataGridView1.RowCount > 0 Then
                 For r = 0 To DataGridView1.RowCount - 1
-                    If DataGridView1.Rows(r).Cells(6).Value.ToString > Principale.IVA3.Text Then
+                    If CDbl(DataGridView1.Rows(r).Cells(6).Value) > CDbl(Principale.IVA3.Text) Then
                         j = 0
                         ' Every matching line is booked into totals row 3, whatever rate it had
                         ' before.
