@@ -230,9 +230,9 @@ L0:
                 objConnection2.Open()
             End If
 
-            Dim strSQLUtente3 As String = "SELECT * FROM Utente WHERE (ID=1)"
-            Dim oCmdUtente3 As MySqlCommand = New MySqlCommand(strSQLUtente3, objConnection)
-            Dim sdrUtente3 As MySqlDataReader = oCmdUtente3.ExecuteReader
+            Dim strSQLUtente3 As String = "SELECT count(*) FROM Utente2 WHERE (ID=1)"
+            Dim oCmdUtente3 As OleDbCommand = New OleDbCommand(strSQLUtente3, objConnection2)
+            Dim sdrUtente3 As OleDbDataReader = oCmdUtente3.ExecuteReader
             Dim intUtente3 As Integer
             sdrUtente3.Read()
             intUtente3 = sdrUtente3(0)
