@@ -258,12 +258,12 @@ dserr:
             If objConnection2.State = ConnectionState.Closed Then
                 objConnection2.Open()
             End If
-            sqlRead = "SELECT * FROM Utente WHERE (ID=1)"
-            Dim objComando_P As New MySqlCommand(sqlRead, objConnection)
-            objDataReader_S = objComando_P.ExecuteReader
-            objDataReader_S.Read()
-            cmdCountA = objDataReader_S(0)
-            objDataReader_S.Close()
+            sqlRead = "SELECT count(*) FROM Utente2 WHERE ID=1"
+            objComando = New OleDbCommand(sqlRead, objConnection2)
+            objDataReader_U = objComando.ExecuteReader
+            objDataReader_U.Read()
+            cmdCountA = objDataReader_U(0)
+            objDataReader_U.Close()
 
             If cmdCountA > 0 Then
                 sqlRead = "UPDATE Utente2 SET NOME=? WHERE ID=1"
