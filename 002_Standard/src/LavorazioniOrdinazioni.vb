@@ -211,6 +211,7 @@ E1:
 
         Else
             modifica()
+            cancella()
         End If
         ' The grid is reloaded after both insert and update so it shows the stored values.
         riempilista()
@@ -219,6 +220,7 @@ E1:
 
 
     Private Sub salvanuovo()
+        On Error GoTo E1
 
 
         Dim myNote(3) As String
@@ -315,7 +317,11 @@ E1:
             MsgBox("La rata è stata inserita.")
         End If
 
+E1:
         If Err.Number <> 0 Then
+            If objConnection.State = ConnectionState.Open Then
+                objConnection.Close()
+            End If
             MsgBox("Unexpected error" & Err.Number.ToString + " in Form " + Me.Name.ToString + vbCrLf + "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim ErrFileName As String = Application.StartupPath & "\Error.log"
             File.AppendAllText(ErrFileName, Date.Now.Day.ToString + "/" + Date.Now.Month.ToString + "/" + Date.Now.Year.ToString + " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & _
@@ -417,6 +423,12 @@ E1:
 
 E1:
         If Err.Number <> 0 Then
+            If reader8 IsNot Nothing Then
+                reader8.Close()
+            End If
+            If objConnection.State = ConnectionState.Open Then
+                objConnection.Close()
+            End If
             MsgBox("Unexpected error" & Err.Number.ToString + " in Form " + Me.Name.ToString + vbCrLf + "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim ErrFileName As String = Application.StartupPath & "\Error.log"
             File.AppendAllText(ErrFileName, Date.Now.Day.ToString + "/" + Date.Now.Month.ToString + "/" + Date.Now.Year.ToString + " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & _
