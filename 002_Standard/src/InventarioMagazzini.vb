@@ -659,6 +659,7 @@ Errore:
             PrintPreviewDialog1.Document.PrinterSettings.PrinterName = Principale.TextBox8.Text
         End If
         PrintPreviewDialog1.ShowDialog()
+        PrintPreviewDialog1.Dispose()
     End Sub
 
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
