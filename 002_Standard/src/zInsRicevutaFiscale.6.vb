@@ -136,7 +136,7 @@ gestisci_errore:
         ' And binds tighter than Or, so TextBox20 alone is enough, otherwise both TextBox19 and
         ' TextBox21 must be filled. A grid row and a ComboBox4 choice are required either way.
         If DataGridView1.RowCount > 0 And (TextBox20.Text <> "" Or TextBox19.Text <> "" And TextBox21.Text <> "") And ComboBox4.Text <> "" Then
-            emettifattura()
+            If Not emettifattura() Then Exit Sub
             MsgBox("Rivevuta Fiscale emessa")
             richiedistampa()
             cancellatutto()
