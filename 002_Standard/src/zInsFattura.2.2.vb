@@ -63,7 +63,7 @@ Partial Public Class zInsFattura
         Else
             Double.TryParse(TextBox12.Text, importo)
             decimaliMOD = Round(importo, 3, MidpointRounding.AwayFromZero)
-            importo = decimaliMOD.ToString & decimali
+            importo = decimaliMOD
             ' Without a discount, the gross unit price is rounded to cents before it is multiplied
             ' by the quantity, and cell 7 is subtracted per unit. Price 0,333, rate 22, quantity
             ' 3: 0,333 + 0,07326 rounds to 0,41, and times 3 gives 1,23.
