@@ -395,7 +395,10 @@ ManageError:
         Else
             Button6.Enabled = False
         End If
+        Dim righe As Integer = DataGridView1.Rows.Count
         inserisciriga()
+        ' A line that inserisciriga could not finish is gone again, and the totals stay as they are.
+        If DataGridView1.Rows.Count = righe Then Exit Sub
         ' Totals are recomputed after the row is inserted so the new row is counted.
         aggiornatotali()
         sistemadecimali()

@@ -10,7 +10,7 @@ Partial Public Class zInsOrdinazione
 
     Private Sub inserisciriga()
         ' Any runtime error below jumps to errore, which shows a message and appends a line to
-        ' Error.log.
+        ' Error.log, and takes the unfinished line off the grid again.
         On Error GoTo errore
         ' The new row is addressed below as the last row of the grid.
         DataGridView1.Rows.Add(1)
@@ -97,6 +97,7 @@ errore:
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbNewLine & _
                "Contattare il Fornitore del Software per segnalare l'errore.")
             File.AppendAllText(Application.StartupPath & "\Error.log", DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbNewLine)
+            DataGridView1.Rows.RemoveAt(DataGridView1.Rows.Count - 1)
             Exit Sub
         End If
     End Sub
