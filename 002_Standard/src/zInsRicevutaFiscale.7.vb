@@ -5,14 +5,6 @@ Imports MySql.Data.MySqlClient
 Partial Public Class zInsRicevutaFiscale
     Inherits System.Windows.Forms.Form
 
-    Private Sub annullaTransazione(ByVal trans As MySqlTransaction)
-        If trans Is Nothing Then Exit Sub
-        Try
-            trans.Rollback()
-        Catch
-        End Try
-    End Sub
-
     ''' <summary>
     ''' Saves one receipt and its linked rows without checks and without asking to print. Any
     ''' runtime error jumps to erroreemettifattura. The inserts run in one transaction, which is
@@ -33,7 +25,6 @@ Partial Public Class zInsRicevutaFiscale
         Dim ky9 As MySqlDataReader
 
         Dim ky11 As MySqlCommand
-        Dim trans As MySqlTransaction = Nothing
 
         Dim NnPRtn As String
 
@@ -68,7 +59,8 @@ Partial Public Class zInsRicevutaFiscale
             objConnection.Open()
         End If
         ky7.Connection = objConnection
-        trans = objConnection.BeginTransaction()
+        ' Closing the connection in erroreemettifattura rolls back what this transaction wrote.
+        Dim trans As MySqlTransaction = objConnection.BeginTransaction()
 
         Dim nfatt As Integer = TextBox1.Text
 
@@ -395,12 +387,10 @@ Partial Public Class zInsRicevutaFiscale
 ' Err.Number is 0 when the normal path falls through to this label, so nothing is reported then.
 erroreemettifattura:
         If Err.Number <> 0 Then
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
             MsgBox("Unexpected error" & Err.Number.ToString() & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim filePath As String = Application.StartupPath & "\Error.log"
             File.AppendAllText(filePath, Date.Now.Day.ToString() & "/" & Date.Now.Month.ToString() & "/" & Date.Now.Year.ToString() & " Ora:" & Now.Hour & ":" & Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
-            ' Err is reported first: the Catch in annullaTransazione clears it.
-            annullaTransazione(trans)
-            If objConnection.State = ConnectionState.Open Then objConnection.Close()
         End If
 
     End Function
