@@ -1,0 +1,65 @@
+Imports System.IO
+Imports NUnit.Framework
+
+' Prima Nota > Partita Doppia and Prima Nota Libera opened on a new shop's plain data.
+<TestFixture>
+Public Class PartitaDoppiaEPrimaNota
+
+    ' Partita Doppia opened on a shop with no payment methods yet, whose only document is a received
+    ' invoice of 200 at 22%: the screen opens and the VAT balance is that invoice's VAT, -44.
+    <Test>
+    Public Sub PartitaDoppiaSoloFatturaRicevutaSenzaPagamenti()
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Try
+            Sqlite("Database.mdb", Fatture.UnaFatturaRicevuta)
+            Premi(principale, "ToolStripMenuItem36")
+            Dim form As Form = Modulo("PartitaDoppia")
+            Attendi(Function() form.Visible)
+            Assert.AreEqual("-44", Casella(form, "TextBox40").Text)
+            Assert.IsEmpty(messaggi)
+        Finally
+            Esci(principale)
+        End Try
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+    End Sub
+
+    ' Partita Doppia opened on a receipt whose customer row is the placeholder 'Nessun Dato' (no VAT
+    ' number, no tax code), beside the shop's till account: the receipt gets an account of its own.
+    <Test>
+    Public Sub PartitaDoppiaRicevutaSenzaDatiCliente()
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Try
+            Sqlite("Database.mdb", Fatture.UnaRicevuta.Replace("(1,'','Verdi','Anna','','','','','','VRDNNA','','','CN')", "(1,'Nessun Dato','','','','','','','','','','','R')") &
+                   "INSERT INTO ContiPD (Descrizione,Piva,CODFISC,IBAN,TIPOLOGIA,IDRag,IDSRag) VALUES ('Cassa negozio','','','','Cassa',0,0);")
+            Premi(principale, "ToolStripMenuItem36")
+            Dim form As Form = Modulo("PartitaDoppia")
+            Attendi(Function() form.Visible)
+            Assert.IsEmpty(messaggi)
+        Finally
+            Esci(principale)
+        End Try
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+        Assert.AreEqual("Cassa negozio|Cassa" & vbLf & "Nessun Dato|Cliente", Sqlite("Database.mdb", "SELECT Descrizione,TIPOLOGIA FROM ContiPD ORDER BY ID"))
+    End Sub
+
+    ' Prima Nota Libera opened on two clients entered without a VAT number: both are listed.
+    <Test>
+    Public Sub PrimaNotaClientiSenzaPartitaIva()
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Try
+            Sqlite("Database.mdb", "INSERT INTO Anagrafica (RagioneSociale,Cognome,Nome,CodiceFiscale) VALUES ('','Rossi','Mario','RSSMRA'),('','Verdi','Anna','VRDNNA');")
+            Premi(principale, "ToolStripMenuItem35")
+            Dim form As Form = Modulo("PrimaNota")
+            Attendi(Function() form.Visible)
+            Assert.AreEqual({"Rossi Mario", "Verdi Anna"}, CType(Casella(form, "ComboBox3"), ComboBox).Items.Cast(Of Object).Select(Function(v) v.ToString()).ToArray())
+            Assert.IsEmpty(messaggi)
+        Finally
+            Esci(principale)
+        End Try
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+    End Sub
+
+End Class
