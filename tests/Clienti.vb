@@ -379,12 +379,12 @@ Public Class Clienti
             End Using
             CType(Casella(immagini, "OpenFileDialog1"), OpenFileDialog).FileName = foto
             ConDialoghi(Sub() Premi(immagini, "Button1"))
-            Dim foto2 As String = Sqlite("Database.mdb", "SELECT Percorso FROM ImmaginiCliente WHERE IDcliente=" & Archivio(remota, "SELECT ID FROM Anagrafica"))
-            Assert.IsTrue(File.Exists(foto2.Replace("\", "/")), foto2)
-            Dim foto3 As DataGridView = Casella(immagini, "DataGridView1")
+            Dim fotoSalvata As String = Sqlite("Database.mdb", "SELECT Percorso FROM ImmaginiCliente WHERE IDcliente=" & Archivio(remota, "SELECT ID FROM Anagrafica"))
+            Assert.IsTrue(File.Exists(fotoSalvata.Replace("\", "/")), fotoSalvata)
+            Dim elencoFoto As DataGridView = Casella(immagini, "DataGridView1")
             Dim clic As Action = Sub()
-                                     foto3.CurrentCell = foto3.Item(1, 0)
-                                     immagini.GetType().GetMethod("DataGridView1_CellClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(immagini, New Object() {foto3, New DataGridViewCellEventArgs(1, 0)})
+                                     elencoFoto.CurrentCell = elencoFoto.Item(1, 0)
+                                     immagini.GetType().GetMethod("DataGridView1_CellClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(immagini, New Object() {elencoFoto, New DataGridViewCellEventArgs(1, 0)})
                                  End Sub
             clic()
             Scrivi(immagini, "TextBox3", "Occhio destro")
@@ -393,7 +393,7 @@ Public Class Clienti
             clic()
             Premi(immagini, "Button3")
             Assert.AreEqual("0", Sqlite("Database.mdb", "SELECT count(*) FROM ImmaginiCliente"))
-            Assert.IsFalse(File.Exists(foto2.Replace("\", "/")))
+            Assert.IsFalse(File.Exists(fotoSalvata.Replace("\", "/")))
             immagini.Close()
             ' DOCUMENTI E FIRMA: a signature drawn, its expiry confirmed, the document's front and
             ' back loaded from their files; saved, then chosen in the list and deleted. They stay in
@@ -425,7 +425,7 @@ Public Class Clienti
             ' invoices module (Principale.TextBox7), so the form is opened as its handler opens it,
             ' behind that check.
             Assert.IsFalse(Casella(scheda, "Button38").Enabled)
-            CType(principale, Form).Controls.Find("FattureINS", True).Single().Text = "SchedaCliente"
+            principale.Controls.Find("FattureINS", True).Single().Text = "SchedaCliente"
             Dim fattura As Form = Apri(z & "InsFattura")
             Assert.AreEqual("Rossi Maria " & Archivio(remota, "SELECT ID FROM Anagrafica"), Casella(fattura, "TextBox19").Text & " " & Casella(fattura, "TextBox21").Text & " " & Casella(fattura, "TextBox6").Text)
         Finally

@@ -127,8 +127,7 @@ Public Class DocumentiDigitati
 
     ' The documents of Emetti read back: each number with its client or supplier and its row.
     Private Shared Sub Letti(ByVal remota As Boolean, ByVal tipo As String, ByVal tabella As String, Optional ByVal immediata As Boolean = True)
-        Dim attesi As String = "1|Montatura" & vbLf & "2|Lenti" & If(immediata, vbLf & "3|Astuccio", "")
-        Assert.AreEqual(attesi, LeggiSu(remota, "SELECT d.Numero,r.Descrizione FROM " & tabella & " d JOIN Contenuto" & tipo & " r ON r.Fattura=d.ID ORDER BY d.Numero"))
+        Assert.AreEqual("1|Montatura" & vbLf & "2|Lenti" & If(immediata, vbLf & "3|Astuccio", ""), LeggiSu(remota, "SELECT d.Numero,r.Descrizione FROM " & tabella & " d JOIN Contenuto" & tipo & " r ON r.Fattura=d.ID ORDER BY d.Numero"))
         Dim clienti As String = LeggiSu(remota, "SELECT d.Numero,c.RagSociale,c.Cognome FROM " & tabella & " d JOIN Cliente" & tipo & " c ON c.Fattura=d.ID ORDER BY d.Numero")
         StringAssert.StartsWith("1|", clienti)
         StringAssert.EndsWith(vbLf & "2|Occhi Spa|" & If(immediata, vbLf & "3||Gialli", ""), clienti)

@@ -195,8 +195,7 @@ Public Class FatturePA
             PassaAMySql(principale)
             FatturaEmessaSuMariaDB()
             messaggi.Clear()
-            Dim fpa As Form = ComponiESalva(principale, "zFatturePA")
-            Clicca(fpa, "Button52") ' GENERA FILE <XML>
+            Clicca(ComponiESalva(principale, "zFatturePA"), "Button52") ' GENERA FILE <XML>
             visti = messaggi.ToArray()
         Finally
             dialoghi.Stop()
@@ -344,8 +343,7 @@ Public Class FatturePA
                 Assert.AreEqual(2, fatture.RowCount, voce(1))
                 fatture.CurrentCell = fatture.Item(1, CInt(voce(2)) - 1)
                 Clicca(elenco, "Button1") ' CREA FATTURA ELETTRONICA v1.2
-                Dim fast As Form = Modulo("FatturePAFast")
-                Clicca(fast, "Button51") ' SALVA DOCUMENTO, the XML, a new document
+                Clicca(Modulo("FatturePAFast"), "Button51") ' SALVA DOCUMENTO, the XML, a new document
             Next
         Finally
             dialoghi.Stop()

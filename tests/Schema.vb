@@ -69,7 +69,7 @@ Public Class Schema
 
         Assert.IsEmpty(messaggi, "message boxes")
         Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
-        Dim presenti As New HashSet(Of String)(primo.Split(ChrW(10)).Select(Function(riga) riga.Split("."c)(0)), StringComparer.OrdinalIgnoreCase)
+        Dim presenti As New HashSet(Of String)(primo.Split(ControlChars.Lf).Select(Function(riga) riga.Split("."c)(0)), StringComparer.OrdinalIgnoreCase)
         Assert.IsEmpty(Tabelle.Split(" "c).Where(Function(t) Not presenti.Contains(t)), "missing tables")
         Assert.AreEqual(primo, secondo)
     End Sub

@@ -373,8 +373,7 @@ Public Class SistemaTS
             Casella(storico, "ComboBox1").Text = "AA"
             CType(Casella(storico, "Button3"), Button).PerformClick()
             ' Anteprima di Stampa, printed from the preview.
-            Dim stampe As String() = StampaPdf(Sub() CType(Casella(storico, "Button15"), Button).PerformClick())
-            Assert.IsTrue(stampe.Any(Function(f) New FileInfo(f).Length > 0))
+            Assert.IsTrue(StampaPdf(Sub() CType(Casella(storico, "Button15"), Button).PerformClick()).Any(Function(f) New FileInfo(f).Length > 0))
             ' Genera Ricevuta Fiscale: what the form hands InsRicevutaFiscale.
             CType(Casella(storico, "Button5"), Button).PerformClick()
             ricevuta = Modulo("InsRicevutaFiscale")
@@ -522,8 +521,7 @@ Public Class SistemaTS
             CType(Casella(utility, "Button57"), Button).PerformClick()
 
             ' STAMPA MODULO 1, printed from its preview.
-            Dim stampe As String() = StampaPdf(Sub() CType(Casella(utility, "Button55"), Button).PerformClick())
-            Assert.IsTrue(stampe.Any(Function(f) New FileInfo(f).Length > 0))
+            Assert.IsTrue(StampaPdf(Sub() CType(Casella(utility, "Button55"), Button).PerformClick()).Any(Function(f) New FileInfo(f).Length > 0))
         Finally
             dialoghi.Stop()
             Esci(principale)

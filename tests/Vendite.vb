@@ -70,8 +70,7 @@ Public Class Vendite
             CType(Casella(form, "ComboBox3"), ComboBox).SelectedIndex = 0
             Casella(form, "TextBox23").Text = "16"
             Clic(form, "Button5") ' Genera Ricevuta Fiscale
-            Dim ricevuta As Form = Modulo("InsRicevutaFiscale")
-            Clic(ricevuta, "Button2") ' IMMEDIATA
+            Clic(Modulo("InsRicevutaFiscale"), "Button2") ' IMMEDIATA
             Assert.Contains("Rivevuta Fiscale emessa", messaggi)
         Finally
             Esci(principale)
