@@ -187,8 +187,8 @@ Partial Public Class VisualFatturaR
                 Else 'Va più su
                     Dim Righe As Integer
                     ' Wrapped line count for long descriptions. For example, 80 characters give
-                    ' Int(2.29) + 1 = 3 lines of 35, 35 and 10.
-                    Righe = CInt((DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length - 1) \ 35 + 1)
+                    ' (80 - 1) \ 35 + 1 = 3 lines of 35, 35 and 10.
+                    Righe = (DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length - 1) \ 35 + 1
                     Dim Len As Integer = 0
                     For K As Integer = 0 To Righe - 1
                         ' Full 35-character chunks are taken while text remains past the chunk;

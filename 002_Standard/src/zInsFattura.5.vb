@@ -145,7 +145,7 @@ errHandler:
             DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(8).Value = valoreimpu
         Else
             Double.TryParse(TextBox12.Text, deci)
-            deci = Math.Round(CDbl(deci), 3, MidpointRounding.AwayFromZero)
+            deci = Math.Round(deci, 3, MidpointRounding.AwayFromZero)
             ' Here the discount is taken from the unit gross before multiplying by cell 1. With
             ' price 10, rate 22, discount 0, cell 1 = 2: (10 + 2.2 − 0) × 2 = 24.4.
             DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(8).Value = Math.Round(Math.Round((deci + (DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(9).Value * (DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(6).Value / 100))) - DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value, 2, MidpointRounding.AwayFromZero) * DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(1).Value, 2, MidpointRounding.AwayFromZero)

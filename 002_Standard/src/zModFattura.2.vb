@@ -245,7 +245,7 @@ errorHandler:
                     For o = 0 To DataGridView1.Rows.Count - 1
                         ' Each row takes (length - 1) \ 35 + 1 printed lines of its column 3 text.
                         ' For example, 34 characters give 1 line, 35 give 1 and 70 give 2.
-                        NumeroRighe = CInt(NumeroRighe + ((DataGridView1.Rows(o).Cells(3).Value.ToString.Length - 1) \ 35 + 1))
+                        NumeroRighe = NumeroRighe + ((DataGridView1.Rows(o).Cells(3).Value.ToString.Length - 1) \ 35 + 1)
                     Next
                     ' If every row fits on one line, a page holds 20 rows. Otherwise it holds 14.
                     If NumeroRighe = DataGridView1.Rows.Count Then

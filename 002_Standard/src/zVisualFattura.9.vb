@@ -536,7 +536,7 @@ Partial Public Class zVisualFattura
             Dim SUBTOTALE As Double
             ' The three boxes must hold numbers. An empty box counts as 0; other text makes CDbl raise an
             ' error, which goes to n and ends this page.
-            SUBTOTALE = (CDbl(IMPONIBILE_TOTALE) - CDbl(TT)) + If(TextBox15.Text = "", 0, CDbl(TextBox15.Text) * 1) + If(TextBox16.Text = "", 0, CDbl(TextBox16.Text) * 1) + If(TextBox17.Text = "", 0, CDbl(TextBox17.Text) * 1)
+            SUBTOTALE = (CDbl(IMPONIBILE_TOTALE) - TT) + If(TextBox15.Text = "", 0, CDbl(TextBox15.Text) * 1) + If(TextBox16.Text = "", 0, CDbl(TextBox16.Text) * 1) + If(TextBox17.Text = "", 0, CDbl(TextBox17.Text) * 1)
 
             Dim T12 As String = SUBTOTALE.ToString().Substring(0, SUBTOTALE.ToString().IndexOf(",") + 2)
 
