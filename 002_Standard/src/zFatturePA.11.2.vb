@@ -284,11 +284,10 @@ Partial Public Class zFatturePA
             Next
             'FINE INSERIMENTO DATI BENI
             'SCRIVO SU TABELLA01___________
-            Dim stampa3 As String = CStr(n)
             SQL = "INSERT INTO Table01 (CampoA1,CampoA2) VALUES (@CampoA1,@CampoA2)"
             Dim objInsert7 As New MySqlCommand(SQL, objConnection)
             objInsert7.Parameters.AddWithValue("@CampoA1", CStr(ultimonumero))
-            objInsert7.Parameters.AddWithValue("@CampoA2", stampa3)
+            objInsert7.Parameters.AddWithValue("@CampoA2", CStr(n))
             Dim objReader7 As MySqlDataAdapter = objInsert7.ExecuteScalar()
             'FINE SCRITTURA SU TABELLA01_______________________
 
