@@ -15,7 +15,7 @@ Partial Public Class zModDDT
 
         On Error GoTo err_
 
-        Dim sconto2prova As Double = CDbl(TextBox14.Text)
+        Dim scontoInserito As Double = CDbl(TextBox14.Text)
         DataGridView1.Rows.Add(1)
         ' inserisce riga nella griglia 1
 
