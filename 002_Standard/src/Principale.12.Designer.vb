@@ -1,4 +1,0 @@
-Partial Class Principale
-    Inherits System.Windows.Forms.Form
-
-End Class

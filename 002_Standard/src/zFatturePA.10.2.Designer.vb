@@ -1,4 +1,0 @@
-Partial Class zFatturePA
-    Inherits System.Windows.Forms.Form
-
-End Class
