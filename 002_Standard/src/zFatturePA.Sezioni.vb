@@ -1,5 +1,5 @@
 ' The handlers of zFatturePA's controls that work as FatturePA's do: they call the Shared members
-' that FatturePA.20.vb writes for both composers.
+' that FatturePA.Sezioni.vb writes for both composers.
 Partial Public Class zFatturePA
     Inherits System.Windows.Forms.Form
 

@@ -1,9 +1,10 @@
 Imports System.IO
 Imports MySql.Data.MySqlClient
 
-' The list of the e-invoices on MariaDB (the ELENCO tab), as FatturePA.13 and .14 have it on the
-' Access files: the search by year and numbering, the row picked, the states set and undone, the
-' PEC account and the send (through FatturePA.InviaPEC), and a saved document loaded back.
+' The list of the e-invoices on MariaDB (the ELENCO tab), as FatturePA.RiempiGrigliaFatture.vb and
+' FatturePA.ImpostaArchiviata.vb have it on the Access files: the search by year and numbering, the row
+' picked, the states set and undone, the PEC account and the send (through FatturePA.InviaPEC), and a
+' saved document loaded back.
 Partial Public Class zFatturePA
     Inherits System.Windows.Forms.Form
 
