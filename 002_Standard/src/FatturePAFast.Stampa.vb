@@ -1,593 +1,549 @@
-#Region "Imports"
-
+Imports System.Data
 Imports System.Data.OleDb
+Imports MySql.Data.MySqlClient
 Imports System.IO
-Imports System.Drawing
-Imports System.Drawing.Color
+Imports System.IO.Compression
+Imports System.Drawing.Printing
+Imports System.Net.Mail
+Imports System.Web.Mail
 Imports System.Drawing.Drawing2D
-
-#End Region
+Imports System.Drawing
+Imports Excel = Microsoft.Office.Interop.Excel
+Imports System.Runtime.InteropServices
 
 Partial Public Class FatturePAFast
     Inherits System.Windows.Forms.Form
 
-#Region " Generazione Fattura da stampare "
 
-    Private Sub PrintDocument1_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument1.PrintPage
-        ' Resume Next covers only opening the connection and creating the fonts. From the next On
-        ' Error on, any error jumps to NessunaRecordSet, skipping the rest of the page; the
-        ' reader and the connection are closed there.
+    ''' <summary>
+    ''' Handles one PrintPage event, so it runs once per printed page. Paging state lives in form
+    ''' fields (STARTC, ENDC, NumPagParziale, NumPagine, NumeroRighe, RIGHEfatte) that carry over
+    ''' between calls. The last page resets them so the next print job starts again from row 0.
+    ''' </summary>
+    Private Sub PrintDocument2_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument2.PrintPage
         On Error Resume Next
-        'Dichiarazioni e creazione "ambiente da lavoro"
-        Dim CMDPrint As New OleDb.OleDbCommand
-        ' The connection is closed at the end of every page, so each PrintPage call reopens it
-        ' here.
-        If objConnection.State = ConnectionState.Closed Then objConnection.Open()
-        CMDPrint.Connection = objConnection
-        'Variabili di Stile
-        Dim TipoChar As String
-        Dim spostamento As Integer = 0
-        Dim IntDescPro As Integer = 35
-        Dim ArialNormale8 As New Font("Arial", 8)
-        Dim ArialNormale10 As New Font("Arial", 10)
-        Dim ArialGrassetto11 As New Font("Arial", 11, FontStyle.Bold)
-        Dim ArialNormale10a As New Font("Arial", 10)
-        Dim ArialNormale16 As New Font("Arial", 16, FontStyle.Bold)
-        Dim ArialNormale7 As New Font("Arial", 7, FontStyle.Bold)
-        'Inserimento Sfondo
+
+        Dim testo As String
+        Dim cmd23 As New OleDbCommand
+        If objConnection.State = ConnectionState.Closed Then
+            objConnection.Open()
+        End If
+        cmd23.Connection = objConnection
+        Dim riga_scritte4 As OleDbDataReader
+        Dim ColWidth As Integer
+        Dim Append As String
+        Dim WrHieFont As New System.Drawing.Font("Arial", 8)
+        Dim WdtFontPageNum As New System.Drawing.Font("Arial", 10)
+        Dim WdtFontCliente As New System.Drawing.Font("Arial", 11, FontStyle.Bold)
+        Dim WdtFontEntete As New System.Drawing.Font("Arial", 10)
+        Dim WdtFont15 As New System.Drawing.Font("Arial", 16, FontStyle.Bold)
+        Dim WdtFontPiva As New System.Drawing.Font("Arial", 7, FontStyle.Bold)
+
+        ColWidth = 0
+        ' Drawn first so that all later text lands on top of the background form.
         e.Graphics.DrawImage(ArcImg.PictureBox1.Image, 0, 0, 800, 1200)
-        'Stampa Dati del Fornitore
-        '``````````````````````````````````````````````````````````````````````````````
-        On Error GoTo NessunaRecordSet
-        Dim strSQL As String = "Select * FROM DatiFatture "      ' strSQL è la variabile contenente la stringa SQL
-        Dim CMD As New OleDbCommand(strSQL, objConnection)    ' CMD è il comando per lavorare con le tabelle
-        Dim rs As OleDbDataReader = CMD.ExecuteReader                   ' rs è il wrapping di lettura
-        ' Only the first DatiFatture record is used. If the table is empty, reading rs(10) raises
-        ' an error and printing ends in the handler.
-        rs.Read()
-        ' Column 10 holds the logo path. A null value cannot convert to String and goes to the
-        ' handler.
-        Dim LOGO As String = rs(10)
-        ' With a logo file present, the seller block prints in 7pt under the image. Without one,
-        ' it prints in 11pt bold at the top.
-        If File.Exists(LOGO) Then
-            Dim ImgLogo As Image = Image.FromFile(LOGO)
-            e.Graphics.DrawImage(ImgLogo, 40, 10, 200, 100)
-            ImgLogo.Dispose()
-            Dim Testo As String = rs(1).ToString 'Cliente
-            e.Graphics.DrawString(Testo, ArialNormale7, System.Drawing.Brushes.Black, 40, 111)
-            Testo = rs(2).ToString & "   N° " & rs(3).ToString 'Sede
-            e.Graphics.DrawString(Testo, ArialNormale7, System.Drawing.Brushes.Black, 40, 121)
-            Testo = "CAP " & rs(4).ToString & " - " & rs(5).ToString & " - " & rs(6).ToString ' Cap/Città/Prov
-            e.Graphics.DrawString(Testo, ArialNormale7, System.Drawing.Brushes.Black, 40, 131)
-            ' Both ids print when both are filled. With an empty CF only the Piva line prints,
-            ' even if Piva is also empty. Otherwise only the CF prints.
-            If rs(7).ToString.TrimEnd(" "c) <> "" And rs(8).ToString.TrimEnd(" "c) <> "" Then           ' Pi.Iva/C.F.
-                Testo = "Piva " & rs(7).ToString & " - CF " & rs(8).ToString
-            ElseIf rs(8).ToString.TrimEnd(" "c) = "" Then
-                Testo = "Piva " & rs(7).ToString
+        Dim selectComand1, LogoFatture As String
+        ' From here on, any error jumps to L0. That skips setting HasMorePages. Before this line,
+        ' errors such as opening the connection or drawing the background are skipped silently.
+        On Error GoTo L0
+        selectComand1 = "Select * FROM DatiFatture "
+        cmd23 = New OleDbCommand(selectComand1, objConnection)
+        ' Only the first row of DatiFatture is used. Fields are read by position, so reordering
+        ' the table's columns changes what is printed. Column 10 is the logo path.
+        riga_scritte4 = cmd23.ExecuteReader
+        riga_scritte4.Read()
+        LogoFatture = riga_scritte4.Item(10)
+
+        ' With a logo file present, the issuer lines go under the logo in small bold at y 111-151.
+        ' Without it, they take the top-left area in the larger bold font.
+        If System.IO.File.Exists(LogoFatture) Then
+            Dim logoImg As Image = Image.FromFile(LogoFatture)
+            e.Graphics.DrawImage(logoImg, 40, 10, 200, 100)
+            logoImg.Dispose()
+
+            testo = riga_scritte4.Item(1).ToString
+            e.Graphics.DrawString(testo, WdtFontPiva, Brushes.Black, 40, 111)
+
+            testo = riga_scritte4.Item(2).ToString & "   N° " & riga_scritte4.Item(3).ToString
+            e.Graphics.DrawString(testo, WdtFontPiva, Brushes.Black, 40, 121)
+
+            testo = "CAP " & riga_scritte4.Item(4).ToString & " - " & riga_scritte4.Item(5).ToString & " - " & riga_scritte4.Item(6).ToString
+            e.Graphics.DrawString(testo, WdtFontPiva, Brushes.Black, 40, 131)
+
+            ' Both IDs filled prints both. An empty column 8 prints only "Piva", even when column
+            ' 7 is empty too. Otherwise only "CF" is printed.
+            If riga_scritte4.Item(7).ToString().ToString.TrimEnd(" ") <> "" And riga_scritte4.Item(8).ToString().ToString.TrimEnd(" ") <> "" Then
+                testo = "Piva " & riga_scritte4.Item(7).ToString & " - CF " & riga_scritte4.Item(8).ToString
+            ElseIf riga_scritte4.Item(8).ToString().ToString.TrimEnd(" ") = "" Then
+                testo = "Piva " & riga_scritte4.Item(7).ToString
             Else
-                Testo = "CF " & rs(8).ToString
+                testo = "CF " & riga_scritte4.Item(8).ToString
             End If
-            e.Graphics.DrawString(Testo, ArialNormale7, System.Drawing.Brushes.Black, 40, 141)
-            If rs(9).ToString <> "" Then '  Registro Sanitario
-                Testo = "Reg. Sanità N° " & rs(9).ToString
-                e.Graphics.DrawString(Testo, ArialNormale7, System.Drawing.Brushes.Black, 40, 151)
+            e.Graphics.DrawString(testo, WdtFontPiva, Brushes.Black, 40, 141)
+            If riga_scritte4.Item(9).ToString <> "" Then
+                testo = "Reg. Sanità N° " & riga_scritte4.Item(9).ToString
+                e.Graphics.DrawString(testo, WdtFontPiva, Brushes.Black, 40, 151)
             End If
         Else
-            Dim Testo As String = rs(1).ToString 'Cliente
-            e.Graphics.DrawString(Testo, ArialGrassetto11, System.Drawing.Brushes.Black, 40, 20)
-            Testo = rs(2).ToString & "   N° " & rs(3).ToString 'Sede
-            e.Graphics.DrawString(Testo, ArialGrassetto11, System.Drawing.Brushes.Black, 40, 45)
-            Testo = "CAP " & rs(4).ToString & " - " & rs(5).ToString & " - " & rs(6).ToString ' Cap/Città/Prov
-            e.Graphics.DrawString(Testo, ArialGrassetto11, System.Drawing.Brushes.Black, 40, 70)
-            If rs(7).ToString.TrimEnd(" "c) <> "" And rs(8).ToString.TrimEnd(" "c) <> "" Then           ' Pi.Iva/C.F.
-                Testo = "Piva " & rs(7).ToString & " - CF " & rs(8).ToString
-            ElseIf rs(8).ToString.TrimEnd(" "c) = "" Then
-                Testo = "Piva " & rs(7).ToString
+            testo = riga_scritte4.Item(1).ToString
+            e.Graphics.DrawString(testo, WdtFontCliente, Brushes.Black, 40, 20)
+
+            testo = riga_scritte4.Item(2).ToString & "   N° " & riga_scritte4.Item(3).ToString
+            e.Graphics.DrawString(testo, WdtFontCliente, Brushes.Black, 40, 45)
+
+            testo = "CAP " & riga_scritte4.Item(4).ToString & " - " & riga_scritte4.Item(5).ToString & " - " & riga_scritte4.Item(6).ToString
+            e.Graphics.DrawString(testo, WdtFontCliente, Brushes.Black, 40, 70)
+
+            If riga_scritte4.Item(7).ToString().ToString.TrimEnd(" ") <> "" And riga_scritte4.Item(8).ToString().ToString.TrimEnd(" ") <> "" Then
+                testo = "Piva " & riga_scritte4.Item(7).ToString & " - CF " & riga_scritte4.Item(8).ToString
+            ElseIf riga_scritte4.Item(8).ToString().ToString.TrimEnd(" ") = "" Then
+                testo = "Piva " & riga_scritte4.Item(7).ToString
             Else
-                Testo = "CF " & rs(8).ToString
+                testo = "CF " & riga_scritte4.Item(8).ToString
             End If
-            e.Graphics.DrawString(Testo, ArialGrassetto11, System.Drawing.Brushes.Black, 40, 95)
-            If rs(9).ToString <> "" Then '  Registro Sanitario
-                Testo = "Reg. Sanità N° " & rs(9).ToString
-                e.Graphics.DrawString(Testo, ArialGrassetto11, System.Drawing.Brushes.Black, 40, 120)
+            e.Graphics.DrawString(testo, WdtFontCliente, Brushes.Black, 40, 95)
+            If riga_scritte4.Item(9).ToString <> "" Then
+                testo = "Reg. Sanità N° " & riga_scritte4.Item(9).ToString
+                e.Graphics.DrawString(testo, WdtFontCliente, Brushes.Black, 40, 120)
             End If
         End If
-        ' The REA line prints in both layouts, at y 200.
-        If rs(15).ToString.TrimEnd(" "c) <> "" Then '  REA
-            Dim Testo = "REA N° " & rs(15).ToString
-            e.Graphics.DrawString(Testo, ArialNormale10a, System.Drawing.Brushes.Black, 40, 200)
+        ' REA is printed at the same spot in both header layouts.
+        If riga_scritte4.Item(15).ToString().ToString.TrimEnd(" ") <> "" Then
+            testo = "REA N° " & riga_scritte4.Item(15).ToString
+            e.Graphics.DrawString(testo, WdtFontEntete, Brushes.Black, 40, 200)
         End If
-        rs.Close()
-        '``````````````````````````````````````````````````````````````````````````````
-        'Stampa Fatturare a
-        Dim Vuscita As String = TextBox54.Text
-        e.Graphics.DrawString(Vuscita, ArialNormale10a, System.Drawing.Brushes.Black, 450, 40)
-        Vuscita = "Via " & TextBox63.Text.TrimStart("V"c) & " N° " & TextBox62.Text
-        e.Graphics.DrawString(Vuscita, ArialNormale10a, System.Drawing.Brushes.Black, 450, 60)
-        Vuscita = TextBox61.Text & " - " & TextBox60.Text & " (" & TextBox59.Text & ")"
-        e.Graphics.DrawString(Vuscita, ArialNormale10a, System.Drawing.Brushes.Black, 450, 80)
-        'Stampa Riferimento Fattura
+        riga_scritte4.Close()
+
+        testo = TextBox54.Text
+        e.Graphics.DrawString(testo, WdtFontEntete, Brushes.Black, 450, 40)
+
+        testo = "Via " & TextBox63.Text.TrimStart("V") & " N° " & TextBox62.Text
+        e.Graphics.DrawString(testo, WdtFontEntete, Brushes.Black, 450, 60)
+
+        testo = TextBox61.Text & " - " & TextBox60.Text & " (" & TextBox59.Text & ")"
+        e.Graphics.DrawString(testo, WdtFontEntete, Brushes.Black, 450, 80)
+
+        ' Customer codes of 13 characters or more switch to the 8-point font at x 640 so they fit.
         If TextBox56.TextLength < 13 Then
-            Vuscita = TextBox56.Text
-            e.Graphics.DrawString(Vuscita, ArialNormale10a, System.Drawing.Brushes.Black, 505, 175)
+            testo = TextBox56.Text
+            e.Graphics.DrawString(testo, WdtFontEntete, Brushes.Black, 505, 175) ' Codice CLiente
         Else
-            Vuscita = TextBox56.Text
-            e.Graphics.DrawString(Vuscita, ArialNormale8, System.Drawing.Brushes.Black, 640, 175)
+            testo = TextBox56.Text
+            e.Graphics.DrawString(testo, WrHieFont, Brushes.Black, 640, 175) ' Codice CLiente
         End If
-        'Stampa No e Data Fattura
-        Dim DataDoc As Date = TextBox74.Text.Substring(8, 2) & "/" & TextBox74.Text.Substring(5, 2) & "/" & TextBox74.Text.Substring(0, 4)
-        Vuscita = "Fattura"
-        e.Graphics.DrawString(Vuscita, ArialNormale10a, System.Drawing.Brushes.Black, 40, 175)
-        ' TextBox74 must hold year, month and day at positions 0, 5 and 8 (year first). Shorter
-        ' text raises an error that ends in the handler.
+        Dim DataFatt1 As Date
+        ' TextBox74 must hold year-month-day at fixed positions, e.g. "2014-03-25". It is rebuilt
+        ' as "25/03/2014" for CDate, which relies on the current culture reading day first.
+        DataFatt1 = CDate(TextBox74.Text.Substring(8, 2) & "/" & TextBox74.Text.Substring(5, 2) & "/" & TextBox74.Text.Substring(0, 4))
+        '*********** N° Fattura
+        testo = "Fattura"
+        e.Graphics.DrawString(testo, WdtFontEntete, Brushes.Black, 40, 175)
+
+        ' Invoices dated before 2013 print number[/suffix]. Later ones insert the year, giving
+        ' "15/2014/A". That form is shifted left 5 units per character so it ends near x 210.
         If Int(TextBox74.Text.Substring(0, 4)) < 2013 Then
-            ' A blank or single-space ComboBox6 adds no suffix to the number.
             If ComboBox6.Text <> " " And ComboBox6.Text <> "" Then
-                Vuscita = TextBox75.Text & "/" & ComboBox6.Text
+                testo = TextBox75.Text & "/" & ComboBox6.Text
             Else
-                Vuscita = TextBox75.Text
+                testo = TextBox75.Text
             End If
-            e.Graphics.DrawString(Vuscita, ArialNormale10a, System.Drawing.Brushes.Black, 210, 175)
+            e.Graphics.DrawString(testo, WdtFontEntete, Brushes.Black, 210, 175) 'N° Fattura
         Else
             If ComboBox6.Text <> " " And ComboBox6.Text <> "" Then
-                Vuscita = TextBox75.Text & "/" & TextBox74.Text.Substring(0, 4) & "/" & ComboBox6.Text
+                testo = TextBox75.Text & "/" & TextBox74.Text.Substring(0, 4) & "/" & ComboBox6.Text
             Else
-                Vuscita = TextBox75.Text & "/" & TextBox74.Text.Substring(0, 4)
+                testo = TextBox75.Text & "/" & TextBox74.Text.Substring(0, 4)
             End If
-            ' The newer number is right-aligned near 210 at 5px per character. "12/2014" (7
-            ' characters) starts at 210 - 35 = 175.
-            e.Graphics.DrawString(Vuscita, ArialNormale10a, System.Drawing.Brushes.Black, 210 - (Vuscita.Length * 5), 175)
+            e.Graphics.DrawString(testo, WdtFontEntete, Brushes.Black, 210 - (testo.Length * 5), 175) 'N° Fattura
         End If
-        ' DataDoc was rebuilt from the day, month and year parts, so it prints in the current
-        ' culture's date format.
-        Vuscita = DataDoc
-        e.Graphics.DrawString(Vuscita, ArialNormale10a, System.Drawing.Brushes.Black, 280, 175)
-        ' Prints the page counter as current page / total pages.
-        Vuscita = NumPagParziale & "/" & NumPagine
-        e.Graphics.DrawString(Vuscita, ArialNormale10a, System.Drawing.Brushes.Black, 375, 175)
-        ' An empty TextBox196 is printed as direct remittance, any other value as bank transfer.
-        If TextBox196.Text = "" Then '  RIMESSA DIRETTA
-            Vuscita = "Rimessa Diretta"
-            e.Graphics.DrawString(Vuscita, ArialNormale10a, System.Drawing.Brushes.Black, 40, 240)
-        Else '  ACCREDITO BANCARIO
-            Vuscita = "Accredito Bancario"
-            e.Graphics.DrawString(Vuscita, ArialNormale10a, System.Drawing.Brushes.Black, 40, 240)
+        testo = DataFatt1
+        e.Graphics.DrawString(testo, WdtFontEntete, Brushes.Black, 280, 175) ' Data Fattura
+        testo = NumPagParziale & "/" & NumPagine
+        e.Graphics.DrawString(testo, WdtFontEntete, Brushes.Black, 375, 175)
+
+        ' An empty TextBox196 means direct remittance; any text means a bank transfer.
+        If TextBox196.Text = "" Then
+            testo = "Rimessa Diretta"
+            e.Graphics.DrawString(testo, WdtFontEntete, Brushes.Black, 40, 240)
+        Else
+            testo = "Accredito Bancario"
+            e.Graphics.DrawString(testo, WdtFontEntete, Brushes.Black, 40, 240)
         End If
+        '*****************************************************************************************************************
+        '***************************************************************************************************************** Stampa scritte dell rigo in fattura
         If NumPagParziale >= NumPagine Then
             STARTC = ENDC
-            ENDC = NumeroRighe
+            ENDC = NumeroRighe 'Mi dice il totale delle righe da stampare
         Else
             STARTC = ENDC
-            ENDC = ENDC + RigheAssegnatePerPagina
+            ENDC = ENDC + 20
         End If
-        ' PAG counts printed lines, not grid rows. A wrapped description advances PAG inside the
-        ' loop, so it uses as many slots of this page's window as it has lines. RigaI advances
-        ' once per pass, so it stays on the grid row being drawn.
-        For PAG = STARTC To ENDC - 1
-            ' RIGHEfatte counts lines already printed. Once it reaches NumeroRighe, nothing more
-            ' is drawn, but RigaI still advances at the end of the pass.
+
+        For i1 As Integer = STARTC To ENDC - 1
+            ' Stops drawing once as many rows as NumeroRighe have been printed, even if the page
+            ' window reaches further.
             If RIGHEfatte - 1 < NumeroRighe - 1 Then
-                'Articolo
-                e.Graphics.DrawString(DataGridView1.Rows(RigaI).Cells(2).Value, ArialNormale10a, System.Drawing.Brushes.Black, 40, 280 + (PAG * 25) - ((NumPagParziale - 1) * RigheAssegnatePerPagina * 25))
-                'Descrizione
-                If DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length < IntDescPro + 1 Then
-                    e.Graphics.DrawString(DataGridView1.Rows(RigaI).Cells(3).Value, ArialNormale10a, System.Drawing.Brushes.Black, 148, 280 + (PAG * 25) - ((NumPagParziale - 1) * RigheAssegnatePerPagina * 25))
-                    'Prezzo Unitario
-                    If UBound(Split(DataGridView1.Rows(RigaI).Cells(4).Value.ToString, ",")) = 1 Then
-                        spostamento = 20
-                        TipoChar = ""
-                    Else
-                        spostamento = 0
-                        TipoChar = ",00"
-                    End If
-                    ' An amount of exactly "0,00" leaves the price column blank.
-                    If DataGridView1.Rows(RigaI).Cells(4).Value <> "0,00" Then
-                        ' Amounts are right-aligned by estimating 5px per character. "12,50" (5
-                        ' characters) lands at 580 - 25 + 20 = 575.
-                        e.Graphics.DrawString(DataGridView1.Rows(RigaI).Cells(4).Value & TipoChar, ArialNormale10a, System.Drawing.Brushes.Black, 580 - (Int(DataGridView1.Rows(RigaI).Cells(4).Value.ToString.Length) * 5) + spostamento, 280 + (PAG * 25) - ((NumPagParziale - 1) * RigheAssegnatePerPagina * 25))
-                    End If
-                    'Prezzo Totale
-                    If UBound(Split(DataGridView1.Rows(RigaI).Cells(5).Value.ToString, ",")) = 1 Then
-                        spostamento = 20
-                        TipoChar = ""
-                    Else
-                        spostamento = 0
-                        TipoChar = ",00"
-                    End If
-                    If DataGridView1.Rows(RigaI).Cells(5).Value <> "0,00" Then
-                        e.Graphics.DrawString(DataGridView1.Rows(RigaI).Cells(5).Value & TipoChar, ArialNormale10a, System.Drawing.Brushes.Black, 700 - (Int(DataGridView1.Rows(RigaI).Cells(5).Value.ToString.Length) * 5) + spostamento, 280 + (PAG * 25) - ((NumPagParziale - 1) * RigheAssegnatePerPagina * 25))
-                    End If
-                    RIGHEfatte += 1
-                Else ' Descrizione articolo maggiore della Riga / Serie di If che controlla la lunghezza della Descrizione
-                    ' Line count is (length - 1) \ 35 + 1, each line holding IntDescPro (35)
-                    ' characters. An 80-character description gives Int(2.29) + 1 = 3 lines:
-                    ' characters 0-34, 35-69 and 70-79.
-                    Dim MultilineDesc As Integer = (DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length - 1) \ IntDescPro + 1
-                    Dim SubStrLen As Integer = 0
-                    For A As Integer = 0 To MultilineDesc - 1 'Mulilinee della Descrizione
-                        If DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length > (A + 1) * IntDescPro Then
-                            SubStrLen = IntDescPro
-                            e.Graphics.DrawString(DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Substring(IntDescPro * A, SubStrLen), ArialNormale10a, System.Drawing.Brushes.Black, 148, 280 + (PAG * 25) - ((NumPagParziale - 1) * RigheAssegnatePerPagina * 25))
-                            PAG = PAG + 1
-                        Else
-                            SubStrLen = DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length - (A * IntDescPro)
-                            e.Graphics.DrawString(DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Substring(IntDescPro * A, SubStrLen), ArialNormale10a, System.Drawing.Brushes.Black, 148, 280 + (PAG * 25) - ((NumPagParziale - 1) * RigheAssegnatePerPagina * 25))
-                        End If
-                    Next
-                    ' RIGHEfatte advances by the number of wrapped lines, matching how NumeroRighe
-                    ' is counted after the last page.
-                    RIGHEfatte += MultilineDesc
-                    'Prezzo Unitario
-                    If UBound(Split(DataGridView1.Rows(RigaI).Cells(4).Value.ToString, ",")) = 1 Then
-                        spostamento = 20
-                        TipoChar = ""
-                    Else
-                        spostamento = 0
-                        TipoChar = ",00"
-                    End If
-                    If DataGridView1.Rows(RigaI).Cells(4).Value <> "0,00" Then
-                        ' PAG has already moved to the last description line, so both prices of a
-                        ' wrapped item print beside its final line.
-                        e.Graphics.DrawString(DataGridView1.Rows(RigaI).Cells(4).Value & TipoChar, ArialNormale10a, System.Drawing.Brushes.Black, 580 - (Int(DataGridView1.Rows(RigaI).Cells(4).Value.ToString.Length) * 5) + spostamento, 280 + (PAG * 25) - ((NumPagParziale - 1) * RigheAssegnatePerPagina * 25))
-                    End If
-                    'Prezzo Totale 
-                    If UBound(Split(DataGridView1.Rows(RigaI).Cells(5).Value.ToString, ",")) = 1 Then
-                        spostamento = 20
-                        TipoChar = ""
-                    Else
-                        spostamento = 0
-                        TipoChar = ",00"
-                    End If
-                    If DataGridView1.Rows(RigaI).Cells(5).Value <> "0,00" Then
-                        e.Graphics.DrawString(DataGridView1.Rows(RigaI).Cells(5).Value & TipoChar, ArialNormale10a, System.Drawing.Brushes.Black, 700 - (Int(DataGridView1.Rows(RigaI).Cells(5).Value.ToString.Length) * 5) + spostamento, 280 + (PAG * 25) - ((NumPagParziale - 1) * RigheAssegnatePerPagina * 25))
-                    End If
-                End If '  Descrizione articolo maggiore della Riga / Fine serie di If che controlla la lunghezza della Descrizione
-                '  SCONTO
-                If DataGridView1.Rows(RigaI).Cells(1).Value <> "0" Then
-                    e.Graphics.DrawString(DataGridView1.Rows(RigaI).Cells(0).Value & " " & DataGridView1.Rows(RigaI).Cells(1).Value, ArialNormale10a, System.Drawing.Brushes.Black, 460 - (Int(DataGridView1.Rows(RigaI).Cells(1).Value.ToString.Length) * 5), 280 + (PAG * 25) - ((NumPagParziale - 1) * RigheAssegnatePerPagina * 25))
+
+                ' A quantity of "0" hides the whole unit-and-quantity text for the row.
+                If DataGridView1.Rows(i1).Cells(1).Value <> "0" Then
+                    ' Y is 280 + i1*25 minus (page-1)*500, so every page starts its first row at
+                    ' 280. Row 23 on page 2 lands at 280 + 575 - 500 = 355. X is moved left 5
+                    ' units per character to right-align the text.
+                    e.Graphics.DrawString(DataGridView1.Rows(i1).Cells(0).Value & " " & DataGridView1.Rows(i1).Cells(1).Value, WdtFontEntete, Brushes.Black, 460 - (Int(DataGridView1.Rows(i1).Cells(1).Value.ToString.Length) * 5), 280 + (i1 * 25) - ((NumPagParziale - 1) * 20 * 25))
                 End If
+                e.Graphics.DrawString(DataGridView1.Rows(i1).Cells(2).Value, WdtFontEntete, Brushes.Black, 40, 280 + (i1 * 25) - ((NumPagParziale - 1) * 20 * 25))
+
+                ' Descriptions over 36 characters drop to the 8-point font to stay inside the
+                ' column.
+                If DataGridView1.Rows(i1).Cells(3).Value.ToString.Length > 36 Then
+                    e.Graphics.DrawString(DataGridView1.Rows(i1).Cells(3).Value, WrHieFont, Brushes.Black, 148, 280 + (i1 * 25) - ((NumPagParziale - 1) * 20 * 25))
+                Else
+                    e.Graphics.DrawString(DataGridView1.Rows(i1).Cells(3).Value, WdtFontEntete, Brushes.Black, 148, 280 + (i1 * 25) - ((NumPagParziale - 1) * 20 * 25))
+                End If
+
+                ' Exactly one comma means the amount already has decimals, so it is printed as is
+                ' and shifted 20 units right. Otherwise ",00" is appended, and that extra text
+                ' takes up the space instead.
+                If UBound(Split(DataGridView1.Rows(i1).Cells(4).Value.ToString, ",")) = 1 Then
+                    ColWidth = 20
+                    Append = ""
+                Else
+                    ColWidth = 0
+                    Append = ",00"
+                End If
+                ' Amounts equal to "0,00" are left blank rather than printed.
+                If DataGridView1.Rows(i1).Cells(4).Value <> "0,00" Then
+                    e.Graphics.DrawString(DataGridView1.Rows(i1).Cells(4).Value & Append, WdtFontEntete, Brushes.Black, 580 - (Int(DataGridView1.Rows(i1).Cells(4).Value.ToString.Length) * 5) + ColWidth, 280 + (i1 * 25) - ((NumPagParziale - 1) * 20 * 25)) ' Prezzo unitario
+                End If
+
+                If UBound(Split(DataGridView1.Rows(i1).Cells(5).Value.ToString, ",")) = 1 Then
+                    ColWidth = 20
+                    Append = ""
+                Else
+                    ColWidth = 0
+                    Append = ",00"
+                End If
+                If DataGridView1.Rows(i1).Cells(5).Value <> "0,00" Then
+                    e.Graphics.DrawString(DataGridView1.Rows(i1).Cells(5).Value & Append, WdtFontEntete, Brushes.Black, 700 - (Int(DataGridView1.Rows(i1).Cells(5).Value.ToString.Length) * 5) + ColWidth, 280 + (i1 * 25) - ((NumPagParziale - 1) * 20 * 25)) ' Prezzo totale
+                End If
+                ' Records how many rows have been drawn so far. The guard above reads it on this
+                ' and later pages.
+                RIGHEfatte = i1 + 1
             End If
-            RigaI += 1
         Next
-        If NumPagParziale >= NumPagine Then
-            Dim Impo1 As Double 'Imponibile aliquota IVA 1
-            Dim Impo2 As Double 'Imponibile aliquota IVA 2
-            Dim Impo3 As Double 'Imponibile aliquota IVA 3
-            Dim Impo4 As Double 'Imponibile aliquota IVA 4
-            Dim Iva1 As Double 'Iva Calcolata aliquota IVA 1
-            Dim Iva2 As Double 'Iva Calcolata aliquota IVA 2
-            Dim Iva3 As Double 'Iva Calcolata aliquota IVA 3
-            Dim Iva4 As Double 'Iva Calcolata aliquota IVA 4
-            Dim StrIva1 As String 'IVA 1 da stampare
-            Dim StrIva2 As String 'IVA 2 da stampare
-            Dim StrIva3 As String 'IVA 3 da stampare
-            Dim StrIva4 As String 'IVA 4 da stampare
-            Dim TotImponibile As Double
-            Dim TotImponibileDefinitivo As Object
-            Dim TotImponibileSempliceStr As String
-            Dim TotImpoDefSemplificato As String = ""
-            Dim TotImposta As Double
-            Dim TOTALEIMPOSTE As String = ""
-            Dim TotImpoStrVal As String
-            Dim ImportoSconto As Double
-            Dim IMPSC1 As Double
-            Dim IMPSC2 As Double
-            Dim IMPSC3 As Double
-            Dim IMPSC4 As Double
-            Dim TotImpo As Double
-            ' The VAT breakdown adds up every grid row, not only this page's rows. Rows are
-            ' grouped by comparing cell 6 as text with FIVA1 to FIVA4. A row whose rate matches
-            ' none of them is left out of Impo and IMPSC but still counted in ImportoSconto.
-            For DB = 0 To DataGridView1.RowCount - 1
-                Select Case DataGridView1.Rows(DB).Cells(6).Value.ToString
+        If NumPagParziale >= NumPagine Then  ' Righe riepiloghi Aliquote x Pagina
+
+            Dim stotdata As String
+            Dim fivato3 As Double = 0
+            Dim fivato3IN As Double = 0
+            Dim fivato4 As Double = 0
+            Dim fivato4IN As Double = 0
+            Dim fivato1 As Double = 0
+            Dim fivato1IN As Double = 0
+            Dim fivato2 As Double = 0
+            Dim fivato2IN As Double = 0
+            Dim tttote1 As Double = 0
+            Dim tttote2 As Double = 0
+            Dim tttote3 As Double = 0
+            Dim tttote4 As Double = 0
+
+            Dim StotIva As String
+            Dim Totiva1 As Double
+            Dim tttimponi As Double = 0
+            Dim ss2 As String = ""
+            Dim ss3 As String
+            ' Walks every grid row, not just this page's rows, because the totals cover the whole
+            ' invoice. Column 6 selects the rate group, which is compared as a string with
+            ' FIVA1..FIVA4.
+            For i As Integer = 0 To DataGridView1.RowCount - 1
+                Select Case DataGridView1.Rows(i).Cells(6).Value.ToString
                     Case FIVA1
-                        Impo1 = Impo1 + (DataGridView1.Rows(DB).Cells(5).Value)
-                        IMPSC1 = IMPSC1 + DataGridView1.Rows(DB).Cells(7).Value
+
+                        fivato1 += (DataGridView1.Rows(i).Cells(5).Value)
+                        fivato1IN += (DataGridView1.Rows(i).Cells(7).Value)
                     Case FIVA2
-                        Impo2 = Impo2 + (DataGridView1.Rows(DB).Cells(5).Value)
-                        IMPSC2 = IMPSC2 + DataGridView1.Rows(DB).Cells(7).Value
+
+                        fivato2 += (DataGridView1.Rows(i).Cells(5).Value)
+                        fivato2IN += (DataGridView1.Rows(i).Cells(7).Value)
                     Case FIVA3
-                        Impo3 = Impo3 + (DataGridView1.Rows(DB).Cells(5).Value)
-                        IMPSC3 = IMPSC3 + DataGridView1.Rows(DB).Cells(7).Value
+
+                        fivato3 += (DataGridView1.Rows(i).Cells(5).Value)
+                        fivato3IN += (DataGridView1.Rows(i).Cells(7).Value)
+
                     Case FIVA4
-                        Impo4 = Impo4 + (DataGridView1.Rows(DB).Cells(5).Value)
-                        IMPSC4 = IMPSC4 + DataGridView1.Rows(DB).Cells(7).Value
+
+                        fivato4 += (DataGridView1.Rows(i).Cells(5).Value)
+                        fivato4IN += (DataGridView1.Rows(i).Cells(7).Value)
+
                 End Select
-                ImportoSconto = ImportoSconto + DataGridView1.Rows(DB).Cells(7).Value
-                ' The breakdown is drawn once, after the last row has been added. An empty grid
-                ' draws no breakdown.
-                If DB = DataGridView1.RowCount - 1 Then
-                    ' StrIva keeps the text up to the first digit after the comma. Its length sets
-                    ' the right-alignment offset, and the branches below choose the zero padding
-                    ' and shift from where the comma sits in it.
-                    StrIva1 = Impo1.ToString.Substring(0, Impo1.ToString.IndexOf(",") + 2)
-                    If UBound(Split(Impo1, ",")) = 1 Then
-                        If Impo1.ToString.LastIndexOf(",") = Impo1.ToString.Length - 2 Then
-                            spostamento = 10
-                            TipoChar = "0"
-                        ElseIf StrIva1.LastIndexOf(",") = StrIva1.Length - 1 Then
-                            spostamento = 20
-                            TipoChar = "00"
+
+                tttimponi += (DataGridView1.Rows(i).Cells(7).Value)
+                ' The summary is drawn inside the loop, at index ENDC - 1. On the last page ENDC
+                ' equals NumeroRighe, so when that matches RowCount the four rate sums are already
+                ' complete here.
+                If i = ENDC - 1 Then
+
+                    ' Splitting on "," assumes ToString writes a decimal comma, so the current
+                    ' culture must use one. A value with no decimals gets ",00" added.
+                    stotdata = fivato1.ToString.Substring(0, Math.Min(fivato1.ToString.IndexOf(",") + 3, fivato1.ToString.Length))
+                    If UBound(Split(fivato1, ",")) = 1 Then
+                        If stotdata.LastIndexOf(",") = stotdata.Length - 2 Then
+                            ColWidth = 10 : Append = "0"
+                        ElseIf stotdata.LastIndexOf(",") = stotdata.Length - 1 Then
+                            ColWidth = 20 : Append = "00"
                         Else
-                            TipoChar = ""
+                            Append = ""
                         End If
                     Else
-                        spostamento = 0
-                        TipoChar = ",00"
+                        ColWidth = 0 : Append = ",00"
                     End If
-                    ' The four rate rows sit 22px apart, at y 873, 895, 917 and 939.
-                    e.Graphics.DrawString(FIVA1 & "%", ArialNormale10a, System.Drawing.Brushes.Black, 97, 873)
-                    e.Graphics.DrawString(Impo1 & TipoChar, ArialNormale10a, System.Drawing.Brushes.Black, 210 - (Int(StrIva1.ToString.Length) * 5) + spostamento, 873)
-                    'Calcolo Imposta
-                    spostamento = 0
-                    ' Tax is (amount minus cell 7 total) / 100 × rate, rounded to two decimals
-                    ' with halves away from zero. 100 with 10 in cell 7 at 22 gives 90 / 100 × 22
-                    ' = 19.8.
-                    Iva1 = ((Impo1 - IMPSC1) / 100) * Principale.IVA1.Text
-                    Iva1 = Math.Round(Iva1, 2, MidpointRounding.AwayFromZero)
-                    StrIva1 = Iva1.ToString.Substring(0, Iva1.ToString.IndexOf(",") + 2)
-                    If UBound(Split(Iva1, ",")) = 1 Then
-                        If Iva1.ToString.LastIndexOf(",") = Iva1.ToString.Length - 2 Then
-                            spostamento = 10
-                            TipoChar = "0"
-                        ElseIf StrIva1.LastIndexOf(",") = StrIva1.Length - 1 Then
-                            spostamento = 20
-                            TipoChar = "00"
+                    e.Graphics.DrawString(FIVA1 & "%", WdtFontEntete, Brushes.Black, 97, 873)
+                    e.Graphics.DrawString(fivato1 & Append, WdtFontEntete, Brushes.Black, 210 - (stotdata.ToString.Length * 5) + ColWidth, 873)
+
+                    ColWidth = 0
+                    '**************************************************************************************************************
+                    tttote1 = (fivato1 - fivato1IN) / 100 * Principale.IVA1.Text
+                    ' Rounds to cents, with halves going away from zero, so 1,225 becomes 1,23
+                    ' rather than 1,22.
+                    tttote1 = Math.Round(tttote1, 2, MidpointRounding.AwayFromZero)
+                    ss3 = tttote1.ToString.Substring(0, Math.Min(tttote1.ToString.IndexOf(",") + 3, tttote1.ToString.Length))
+                    If UBound(Split(tttote1, ",")) = 1 Then
+                        If ss3.LastIndexOf(",") = ss3.Length - 2 Then
+                            ColWidth = 10 : Append = "0"
+                        ElseIf ss3.LastIndexOf(",") = ss3.Length - 1 Then
+                            ColWidth = 20 : Append = "00"
                         Else
-                            TipoChar = ""
+                            Append = ""
                         End If
                     Else
-                        spostamento = 0
-                        TipoChar = ",00"
+                        ColWidth = 0 : Append = ",00"
                     End If
-                    e.Graphics.DrawString(Iva1 & TipoChar, ArialNormale10a, System.Drawing.Brushes.Black, 300 - (Int(Iva1.ToString.Length) * 5) + spostamento, 873)
-                    StrIva2 = Impo2.ToString.Substring(0, Impo2.ToString.IndexOf(",") + 2)
-                    If UBound(Split(Impo2, ",")) = 1 Then
-                        If Impo2.ToString.LastIndexOf(",") = Impo2.ToString.Length - 2 Then
-                            spostamento = 10
-                            TipoChar = "0"
-                        ElseIf StrIva2.LastIndexOf(",") = StrIva2.Length - 1 Then
-                            spostamento = 20
-                            TipoChar = "00"
+                    e.Graphics.DrawString(tttote1 & Append, WdtFontEntete, Brushes.Black, 300 - (tttote1.ToString.Length * 5) + ColWidth, 873)
+
+                    ss3 = fivato2.ToString.Substring(0, Math.Min(fivato2.ToString.IndexOf(",") + 3, fivato2.ToString.Length))
+                    If UBound(Split(fivato2, ",")) = 1 Then
+                        If ss3.LastIndexOf(",") = ss3.Length - 2 Then
+                            ColWidth = 10 : Append = "0"
+                        ElseIf ss3.LastIndexOf(",") = ss3.Length - 1 Then
+                            ColWidth = 20 : Append = "00"
                         Else
-                            TipoChar = ""
+                            Append = ""
                         End If
                     Else
-                        spostamento = 0
-                        TipoChar = ",00"
+                        ColWidth = 0 : Append = ",00"
                     End If
-                    e.Graphics.DrawString(FIVA2 & "%", ArialNormale10a, System.Drawing.Brushes.Black, 97, 895)
-                    e.Graphics.DrawString(Impo2 & TipoChar, ArialNormale10a, System.Drawing.Brushes.Black, 210 - (Int(StrIva2.ToString.Length) * 5) + spostamento, 895)
-                    'Calcolo imposta
-                    Iva2 = ((Impo2 - IMPSC2) / 100) * FIVA2
-                    Iva2 = Math.Round(Iva2, 2, MidpointRounding.AwayFromZero)
-                    StrIva2 = Iva2.ToString.Substring(0, Iva2.ToString.IndexOf(",") + 2)
-                    If UBound(Split(Iva2, ",")) = 1 Then
-                        If Iva2.ToString.LastIndexOf(",") = Iva2.ToString.Length - 2 Then
-                            spostamento = 10
-                            TipoChar = "0"
-                        ElseIf StrIva2.LastIndexOf(",") = StrIva2.Length - 1 Then
-                            spostamento = 20
-                            TipoChar = "00"
+                    e.Graphics.DrawString(FIVA2 & "%", WdtFontEntete, Brushes.Black, 97, 895)
+                    e.Graphics.DrawString(fivato2 & Append, WdtFontEntete, Brushes.Black, 210 - (ss3.ToString.Length * 5) + ColWidth, 895)
+
+                    '**************************************************************************************************************
+                    tttote2 = (fivato2 - fivato2IN) / 100 * FIVA2
+                    tttote2 = Math.Round(tttote2, 2, MidpointRounding.AwayFromZero)
+                    ss3 = tttote2.ToString.Substring(0, Math.Min(tttote2.ToString.IndexOf(",") + 3, tttote2.ToString.Length))
+                    If UBound(Split(tttote2, ",")) = 1 Then
+                        If ss3.LastIndexOf(",") = ss3.Length - 2 Then
+                            ColWidth = 10 : Append = "0"
+                        ElseIf ss3.LastIndexOf(",") = ss3.Length - 1 Then
+                            ColWidth = 20 : Append = "00"
                         Else
-                            TipoChar = ""
+                            Append = ""
                         End If
                     Else
-                        spostamento = 0
-                        TipoChar = ",00"
+                        ColWidth = 0 : Append = ",00"
                     End If
-                    e.Graphics.DrawString(Iva2 & TipoChar, ArialNormale10a, System.Drawing.Brushes.Black, 300 - (Int(StrIva2.ToString.Length) * 5) + spostamento, 895)
-                    StrIva3 = Impo3.ToString.Substring(0, Impo3.ToString.IndexOf(",") + 2)
-                    If UBound(Split(Impo3, ",")) = 1 Then
-                        If Impo3.ToString.LastIndexOf(",") = Impo3.ToString.Length - 2 Then
-                            spostamento = 10
-                            TipoChar = "0"
-                        ElseIf StrIva3.LastIndexOf(",") = StrIva3.Length - 1 Then
-                            spostamento = 20
-                            TipoChar = "00"
+                    e.Graphics.DrawString(tttote2 & Append, WdtFontEntete, Brushes.Black, 300 - (ss3.ToString.Length * 5) + ColWidth, 895)
+
+
+                    ss3 = fivato3.ToString.Substring(0, Math.Min(fivato3.ToString.IndexOf(",") + 3, fivato3.ToString.Length))
+                    If UBound(Split(fivato3, ",")) = 1 Then
+                        If ss3.LastIndexOf(",") = ss3.Length - 2 Then
+                            ColWidth = 10 : Append = "0"
+                        ElseIf ss3.LastIndexOf(",") = ss3.Length - 1 Then
+                            ColWidth = 20 : Append = "00"
                         Else
-                            TipoChar = ""
+                            Append = ""
                         End If
                     Else
-                        spostamento = 0
-                        TipoChar = ",00"
+                        ColWidth = 0 : Append = ",00"
                     End If
-                    e.Graphics.DrawString(FIVA3 & "%", ArialNormale10a, System.Drawing.Brushes.Black, 90, 917)
-                    e.Graphics.DrawString(Impo3 & TipoChar, ArialNormale10a, System.Drawing.Brushes.Black, 210 - (Int(StrIva3.ToString.Length) * 5) + spostamento, 917)
-                    'Calcolo Imposta
-                    Iva3 = ((Impo3 - IMPSC3) / 100) * FIVA3
-                    Iva3 = Math.Round(Iva3, 2, MidpointRounding.AwayFromZero)
-                    StrIva3 = Iva3.ToString.Substring(0, Iva3.ToString.IndexOf(",") + 2)
-                    If UBound(Split(Iva3, ",")) = 1 Then
-                        If Iva3.ToString.LastIndexOf(",") = Iva3.ToString.Length - 2 Then
-                            spostamento = 10
-                            TipoChar = "0"
-                        ElseIf StrIva3.LastIndexOf(",") = StrIva3.Length - 1 Then
-                            spostamento = 20
-                            TipoChar = "00"
+                    e.Graphics.DrawString(FIVA3 & "%", WdtFontEntete, Brushes.Black, 90, 917)
+                    e.Graphics.DrawString(fivato3 & Append, WdtFontEntete, Brushes.Black, 210 - (ss3.ToString.Length * 5) + ColWidth, 917)
+
+                    '**************************************************************************************************************
+                    tttote3 = (fivato3 - fivato3IN) / 100 * FIVA3
+                    tttote3 = Math.Round(tttote3, 2, MidpointRounding.AwayFromZero)
+
+                    ss3 = tttote3.ToString.Substring(0, Math.Min(tttote3.ToString.IndexOf(",") + 3, tttote3.ToString.Length))
+                    If UBound(Split(tttote3, ",")) = 1 Then
+                        If ss3.LastIndexOf(",") = ss3.Length - 2 Then
+                            ColWidth = 10 : Append = "0"
+                        ElseIf ss3.LastIndexOf(",") = ss3.Length - 1 Then
+                            ColWidth = 20 : Append = "00"
                         Else
-                            TipoChar = ""
+                            Append = ""
                         End If
                     Else
-                        spostamento = 0
-                        TipoChar = ",00"
+                        ColWidth = 0 : Append = ",00"
                     End If
-                    e.Graphics.DrawString(Iva3 & TipoChar, ArialNormale10a, System.Drawing.Brushes.Black, 300 - (Int(StrIva3.ToString.Length) * 5) + spostamento, 917)
-                    StrIva4 = Impo4.ToString.Substring(0, Impo4.ToString.IndexOf(",") + 2)
-                    If UBound(Split(StrIva4, ",")) = 1 Then
-                        If Impo4.ToString.LastIndexOf(",") = Impo4.ToString.Length - 2 Then
-                            spostamento = 10
-                            TipoChar = "0"
-                        ElseIf StrIva4.LastIndexOf(",") = StrIva4.Length - 1 Then
-                            spostamento = 20
-                            TipoChar = "00"
+                    e.Graphics.DrawString(tttote3 & Append, WdtFontEntete, Brushes.Black, 300 - (ss3.ToString.Length * 5) + ColWidth, 917)
+
+
+                    ss3 = fivato4.ToString.Substring(0, Math.Min(fivato4.ToString.IndexOf(",") + 3, fivato4.ToString.Length))
+                    If UBound(Split(ss3, ",")) = 1 Then
+                        If ss3.LastIndexOf(",") = ss3.Length - 2 Then
+                            ColWidth = 10 : Append = "0"
+                        ElseIf ss3.LastIndexOf(",") = ss3.Length - 1 Then
+                            ColWidth = 20 : Append = "00"
                         Else
-                            TipoChar = ""
+                            Append = ""
                         End If
                     Else
-                        spostamento = 0
-                        TipoChar = ",00"
+                        ColWidth = 0 : Append = ",00"
                     End If
-                    e.Graphics.DrawString(FIVA4 & "%", ArialNormale10a, System.Drawing.Brushes.Black, 90, 939)
-                    e.Graphics.DrawString(Impo4 & TipoChar, ArialNormale10a, System.Drawing.Brushes.Black, 210 - (Int(StrIva4.ToString.Length) * 5) + spostamento, 939)
-                    'Calcolo Imposta
-                    Iva4 = ((Impo4 - IMPSC4) / 100) * FIVA4
-                    Iva4 = Math.Round(Iva4, 2, MidpointRounding.AwayFromZero)
-                    StrIva4 = Iva4.ToString.Substring(0, Iva4.ToString.IndexOf(",") + 2)
-                    If UBound(Split(Iva4, ",")) = 1 Then
-                        If Iva4.ToString.LastIndexOf(",") = Iva4.ToString.Length - 2 Then
-                            spostamento = 10
-                            TipoChar = "0"
-                        ElseIf StrIva4.LastIndexOf(",") = StrIva4.Length - 1 Then
-                            spostamento = 20
-                            TipoChar = "00"
+                    e.Graphics.DrawString(FIVA4 & "%", WdtFontEntete, Brushes.Black, 90, 939)
+                    e.Graphics.DrawString(fivato4 & Append, WdtFontEntete, Brushes.Black, 210 - (ss3.ToString.Length * 5) + ColWidth, 939)
+
+                    '**************************************************************************************************************
+                    tttote4 = (fivato4 - fivato4IN) / 100 * FIVA4
+                    tttote4 = Math.Round(tttote4, 2, MidpointRounding.AwayFromZero)
+                    ss3 = tttote4.ToString.Substring(0, Math.Min(tttote4.ToString.IndexOf(",") + 3, tttote4.ToString.Length))
+                    If UBound(Split(tttote4, ",")) = 1 Then
+                        If ss3.LastIndexOf(",") = ss3.Length - 2 Then
+                            ColWidth = 10 : Append = "0"
+                        ElseIf ss3.LastIndexOf(",") = ss3.Length - 1 Then
+                            ColWidth = 20 : Append = "00"
                         Else
-                            TipoChar = ""
+                            Append = ""
                         End If
                     Else
-                        spostamento = 0
-                        TipoChar = ",00"
+                        ColWidth = 0 : Append = ",00"
                     End If
-                    e.Graphics.DrawString(Iva4 & TipoChar, ArialNormale10a, System.Drawing.Brushes.Black, 300 - (Int(StrIva4.ToString.Length) * 5) + spostamento, 939)
+                    e.Graphics.DrawString(tttote4 & Append, WdtFontEntete, Brushes.Black, 300 - (ss3.ToString.Length * 5) + ColWidth, 939)
+
+
                 End If
             Next
-            ' TotImponibile is the sum of the cell 7 totals of the four matched rates, printed at
-            ' x 250.
-            TotImponibile = IMPSC1 + IMPSC2 + IMPSC3 + IMPSC4
-            TotImponibileSempliceStr = TotImponibile.ToString.Substring(0, TotImponibile.ToString.IndexOf(",") + 2)
-            If UBound(Split(TotImponibile, ",")) = 1 Then
-                If TotImponibile.ToString.LastIndexOf(",") = TotImponibile.ToString.Length - 2 Then
-                    spostamento = 10
-                    TipoChar = "0"
-                ElseIf TotImponibileSempliceStr.LastIndexOf(",") = TotImponibileSempliceStr.Length - 1 Then
-                    spostamento = 20
-                    TipoChar = "00"
+            ' Overwrites the running total from the loop. Rows whose column 6 matches none of
+            ' FIVA1..FIVA4 are left out of every total.
+            tttimponi = fivato1IN + fivato2IN + fivato3IN + fivato4IN
+
+            ss3 = tttimponi.ToString.Substring(0, Math.Min(tttimponi.ToString.IndexOf(",") + 3, tttimponi.ToString.Length))
+            If UBound(Split(tttimponi, ",")) = 1 Then
+                If ss3.LastIndexOf(",") = ss3.Length - 2 Then
+                    ColWidth = 10 : Append = "0"
+                ElseIf ss3.LastIndexOf(",") = ss3.Length - 1 Then
+                    ColWidth = 20 : Append = "00"
                 Else
-                    TipoChar = ""
+                    Append = ""
                 End If
             Else
-                spostamento = 0
-                TipoChar = ",00"
+                ColWidth = 0 : Append = ",00"
             End If
-            e.Graphics.DrawString(TotImponibile & TipoChar, ArialNormale10a, System.Drawing.Brushes.Black, 250 - (Int(TotImponibileSempliceStr.ToString.Length) * 5) + spostamento, 807)
-            ' TotImponibileDefinitivo is the sum of the cell 5 totals of the four matched rates,
-            ' printed at x 90.
-            TotImponibileDefinitivo = Impo1 + Impo2 + Impo3 + Impo4
-            TotImpoDefSemplificato = TotImponibileDefinitivo.ToString.Substring(0, TotImponibileDefinitivo.ToString.IndexOf(",") + 2)
-            If UBound(Split(TotImponibileDefinitivo, ",")) = 1 Then
-                If TotImponibileDefinitivo.ToString.LastIndexOf(",") = TotImponibileDefinitivo.ToString.Length - 2 Then
-                    spostamento = 10
-                    TipoChar = "0"
-                ElseIf TotImpoDefSemplificato.LastIndexOf(",") = TotImpoDefSemplificato.Length - 1 Then
-                    spostamento = 20
-                    TipoChar = "00"
+            e.Graphics.DrawString(tttimponi & Append, WdtFontEntete, Brushes.Black, 250 - (ss3.ToString.Length * 5) + ColWidth, 807)
+
+            Dim TotaleDocu, Totalenetto As Object
+            Dim ss1 As String = ""
+            Dim tott As Double
+            TotaleDocu = fivato1 + fivato2 + fivato3 + fivato4
+
+            ss2 = TotaleDocu.ToString.Substring(0, Math.Min(TotaleDocu.ToString.IndexOf(",") + 3, TotaleDocu.ToString.Length))
+            If UBound(Split(TotaleDocu, ",")) = 1 Then
+                If ss2.LastIndexOf(",") = ss2.Length - 2 Then
+                    ColWidth = 10 : Append = "0"
+                ElseIf ss2.LastIndexOf(",") = ss2.Length - 1 Then
+                    ColWidth = 20 : Append = "00"
                 Else
-                    TipoChar = ""
+                    Append = ""
                 End If
             Else
-                spostamento = 0
-                TipoChar = ",00"
+                ColWidth = 0 : Append = ",00"
             End If
-            e.Graphics.DrawString(TotImponibileDefinitivo & TipoChar, ArialNormale10a, System.Drawing.Brushes.Black, 90 - (Int(TotImpoDefSemplificato.ToString.Length) * 5) + spostamento, 807)
-            ' The value printed at x 700 on the 807 row is the cell 5 sum minus the cell 7 sum.
-            TotImposta = TotImponibileDefinitivo - TotImponibile
-            TOTALEIMPOSTE = TotImposta.ToString.Substring(0, TotImposta.ToString.IndexOf(",") + 2)
-            If UBound(Split(TotImposta, ",")) = 1 Then
-                If TotImposta.ToString.LastIndexOf(",") = TotImposta.ToString.Length - 2 Then
-                    spostamento = 10
-                    TipoChar = "0"
-                ElseIf TOTALEIMPOSTE.LastIndexOf(",") = TOTALEIMPOSTE.Length - 1 Then
-                    spostamento = 20
-                    TipoChar = "00"
+            e.Graphics.DrawString(TotaleDocu & Append, WdtFontEntete, Brushes.Black, 90 - (ss2.ToString.Length * 5) + ColWidth, 807)
+
+            ' The difference between column 5 and column 7 sums is printed at the right of the
+            ' totals row.
+            tott = TotaleDocu - tttimponi
+            ss1 = tott.ToString.Substring(0, Math.Min(tott.ToString.IndexOf(",") + 3, tott.ToString.Length))
+            If UBound(Split(tott, ",")) = 1 Then
+                If ss1.LastIndexOf(",") = ss1.Length - 2 Then
+                    ColWidth = 10 : Append = "0"
+                ElseIf ss1.LastIndexOf(",") = ss1.Length - 1 Then
+                    ColWidth = 20 : Append = "00"
                 Else
-                    TipoChar = ""
+                    Append = ""
                 End If
             Else
-                spostamento = 0
-                TipoChar = ",00"
+                ColWidth = 0 : Append = ",00"
             End If
-            e.Graphics.DrawString(TotImposta & TipoChar, ArialNormale10a, System.Drawing.Brushes.Black, 700 - (Int(TotImposta.ToString.Length) * 5) + spostamento, 807)
-            ' The tax total adds the four already-rounded per-rate taxes, so it can differ from
-            ' rounding the sum.
-            TotImpo = Iva1 + Iva2 + Iva3 + Iva4
-            TotImpoStrVal = TotImpo.ToString.Substring(0, TotImpo.ToString.IndexOf(",") + 2)
-            If UBound(Split(TotImpo, ",")) = 1 Then
-                If TotImpo.ToString.LastIndexOf(",") = TotImpo.ToString.Length - 2 Then
-                    spostamento = 10
-                    TipoChar = "0"
-                ElseIf TotImpoStrVal.LastIndexOf(",") = TotImpoStrVal.Length - 1 Then
-                    spostamento = 20
-                    TipoChar = "00"
+            e.Graphics.DrawString(tott & Append, WdtFontEntete, Brushes.Black, 700 - (tott.ToString.Length * 5) + ColWidth, 807)
+
+            Totiva1 = tttote1 + tttote2 + tttote3 + tttote4
+            StotIva = Totiva1.ToString.Substring(0, Math.Min(Totiva1.ToString.IndexOf(",") + 3, Totiva1.ToString.Length))
+            If UBound(Split(Totiva1, ",")) = 1 Then
+                If StotIva.LastIndexOf(",") = StotIva.Length - 2 Then
+                    ColWidth = 10 : Append = "0"
+                ElseIf StotIva.LastIndexOf(",") = StotIva.Length - 1 Then
+                    ColWidth = 20 : Append = "00"
                 Else
-                    TipoChar = ""
+                    Append = ""
                 End If
             Else
-                spostamento = 0
-                TipoChar = ",00"
+                ColWidth = 0 : Append = ",00"
             End If
-            e.Graphics.DrawString(TotImpo & TipoChar, ArialNormale10a, System.Drawing.Brushes.Black, 595 - (Int(TotImpoStrVal.ToString.Length) * 5) + spostamento, 840)
-            Dim TOTALEFATTURACONSCONTO As Object
-            TOTALEFATTURACONSCONTO = TotImposta + TotImpo
-            ' The printed invoice total is read from the first row, column 1, of DataGridView3.
-            TOTALEFATTURACONSCONTO = DataGridView3.Item(1, 0).Value
-            If UBound(Split(TOTALEFATTURACONSCONTO, ",")) = 1 Then
-                spostamento = 20
-                TipoChar = ""
+            e.Graphics.DrawString(Totiva1 & Append, WdtFontEntete, Brushes.Black, 595 - (StotIva.ToString.Length * 5) + ColWidth, 840)
+            Totalenetto = tott + Totiva1
+            ' The printed grand total is the value in DataGridView3 column 1, row 0. The sum on
+            ' the line above never reaches the page.
+            Totalenetto = DataGridView3.Item(1, 0).Value
+
+            If UBound(Split(Totalenetto, ",")) = 1 Then
+                ColWidth = 20 : Append = ""
             Else
-                spostamento = 0
-                TipoChar = ",00"
+                ColWidth = 0 : Append = ",00"
             End If
-            e.Graphics.DrawString(TOTALEFATTURACONSCONTO & TipoChar, ArialNormale10a, System.Drawing.Brushes.Black, 700 - (Int(TOTALEFATTURACONSCONTO.ToString.Length) * 5) + spostamento, 840)
-            ' After the last page, all form-level counters are reset and NumeroRighe and NumPagine
-            ' are recomputed from the grid. The next print or preview then starts from page 1 with
-            ' the current rows.
-            e.HasMorePages = False
+            e.Graphics.DrawString(Totalenetto & Append, WdtFontEntete, Brushes.Black, 700 - (Totalenetto.ToString.Length * 5) + ColWidth, 840)
+
+            ' False ends the print job. The reset that follows makes the next print start again at
+            ' page 1, row 0.
+            e.HasMorePages = False 'controlla se ci sono altre pagine
             STARTC = 0
             ENDC = 0
             NumPagParziale = 1
-            NumeroRighe = 0
-            For TR = 0 To DataGridView1.Rows.Count - 1
-                ' This divisor of 35 must equal IntDescPro used for wrapping. Otherwise
-                ' NumeroRighe and the page count disagree with the lines actually printed.
-                NumeroRighe = NumeroRighe + ((DataGridView1.Rows(TR).Cells(3).Value.ToString.Length - 1) \ 35 + 1)
-            Next
-            ' The page count rounds up, and the 0.01 keeps exact multiples from adding an empty
-            ' page. With 20 lines per page, 45 lines give Int(3.24) = 3 pages and 40 lines give
-            ' Int(2.99) = 2.
-            NumPagine = Int(1 + (NumeroRighe / RigheAssegnatePerPagina - 0.01))
+            NumeroRighe = DataGridView1.Rows.Count
+            ' Int(1 + rows/20 - 0.01) rounds up to whole pages of 20 rows. 45 rows gives 3.24, so
+            ' 3 pages. 40 rows gives 2.99, so 2 pages. 0 rows gives 0 pages.
+            NumPagine = Int(1 + (DataGridView1.Rows.Count / 20 - 0.01))
             RIGHEfatte = 0
-            RigaI = 0
         Else
-            ' Only the page number moves here. STARTC, ENDC, RIGHEfatte and RigaI carry over so
-            ' the next call continues from the same grid row.
-            e.HasMorePages = True
+            ' True makes the framework raise PrintPage again. ENDC already holds the first row of
+            ' the next page.
+            e.HasMorePages = True 'controlla se ci sono altre pagine
             NumPagParziale = NumPagParziale + 1
         End If
-        ' This runs only when the page finished without an error.
-        If objConnection.State = ConnectionState.Open Then objConnection.Close()
-NessunaRecordSet:
-        If rs IsNot Nothing AndAlso Not rs.IsClosed Then rs.Close()
-        If objConnection.State = ConnectionState.Open Then objConnection.Close()
-        'Errore Non Gestito - Ultima istruzione in ogni Sub/Function
-        If Err.Number <> 0 Then
-            ' The handler label is also reached after a normal page. The message and log entry
-            ' appear only when Err.Number is set, and entries are appended to Error.log in the
-            ' startup folder.
-            MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
-            'SCRITTURA SU FILE
-            File.AppendAllText(Application.StartupPath & "\Error.log", System.DateTime.Now.Day.ToString & "/" & System.DateTime.Now.Month.ToString & "/" & System.DateTime.Now.Year.ToString & " Ora:" & System.DateTime.Now.Hour & ":" & System.DateTime.Now.Minute & " - Error Number: " & Err.Number() & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
-        Else
-        End If
-        ArialNormale8.Dispose()
-        ArialNormale10.Dispose()
-        ArialGrassetto11.Dispose()
-        ArialNormale10a.Dispose()
-        ArialNormale16.Dispose()
-        ArialNormale7.Dispose()
-    End Sub
 
-#End Region
+        ' Reached only when no error occurred. The connection is reopened at the start of each
+        ' page.
+        If objConnection.State = ConnectionState.Open Then
+            objConnection.Close()
+        End If
+
+L0:
+        If riga_scritte4 IsNot Nothing AndAlso Not riga_scritte4.IsClosed Then riga_scritte4.Close()
+        If objConnection.State = ConnectionState.Open Then
+            objConnection.Close()
+        End If
+        ' Also reached on the normal path, where Err.Number is 0 and nothing is shown. Err.Erl
+        ' reports numbered-label lines only, so it logs 0 here. Date and time are written without
+        ' zero padding.
+        If Err.Number <> 0 Then
+            MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
+            File.AppendAllText(Application.StartupPath & "\Error.log", Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl() & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
+        End If
+        WrHieFont.Dispose()
+        WdtFontPageNum.Dispose()
+        WdtFontCliente.Dispose()
+        WdtFontEntete.Dispose()
+        WdtFont15.Dispose()
+        WdtFontPiva.Dispose()
+    End Sub
 
 End Class

@@ -1,740 +1,694 @@
-Imports System.Data.Sql
-Imports System.Data.SqlClient
 Imports System.Drawing.Printing
-Imports System.Data.OleDb
-Imports System.Drawing.Text
+Imports System.Math
 Imports System.IO
-
+Imports System.Drawing
 Partial Public Class ModFattura
     Inherits System.Windows.Forms.Form
 
-
     ''' <summary>
-    ''' Draws one page per call. The page position is kept across calls in STARTC, ENDC, RigaI,
-    ''' RIGHEfatte, NumPagParziale and NumPagine. Only the last page resets them.
+    ''' Runs once per printed page. Paging state lives in NumPagParziale, NumPagine, STARTC, ENDC,
+    ''' NumeroRighe and RIGHEfatte. Before the first page these must hold page 1, no rows done and
+    ''' the row counts. The last page resets them for the next run.
     ''' </summary>
-    Private Sub PrintDocument1_PrintPage(ByVal sender As Object, ByVal e As PrintPageEventArgs) Handles PrintDocument1.PrintPage
-
-        ' Errors in the header part are skipped and drawing goes on with the next statement. A
-        ' missing invoice or header row leaves the header blank or partial rather than stopping
-        ' the page.
+    Private Sub PrintDocument2_PrintPage(ByVal sender As System.Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument2.PrintPage
+        ' Until the On Error GoTo L0 below, any failing statement is skipped and drawing goes on,
+        ' so errors in the header queries reach neither the message box nor the log.
         On Error Resume Next
-
-        Dim objCommand_APRI As New OleDbCommand
-        ' The shared connection is opened here if it is closed. It is closed again at the end of
-        ' each page drawn without error.
+        Dim Rx As Integer
+        Dim Add As String
+        Dim cmd As New OleDb.OleDbCommand
         If objConnection.State = ConnectionState.Closed Then objConnection.Open()
-        objCommand_APRI.Connection = objConnection
+        cmd.Connection = objConnection
+        Rx = 0
 
-        Dim cmdSelect, cmdSelect1 As OleDbCommand, dtrRead, dtrRead1 As OleDbDataReader
-        ' INC is the number of description characters per printed line. A description of INC
-        ' characters or fewer is printed on one line.
-        Dim INC As Integer = 35
-        Dim INC2 As Integer = 0
-        Dim filtro As String
+        Dim font7 As New Font("Arial", 8)
+        Dim font9 As New Font("Arial", 10)
+        Dim font10 As New Font("Arial", 11, FontStyle.Bold)
+        Dim font12 As New Font("Arial", 10)
+        Dim font100 As New Font("Arial", 16, FontStyle.Bold)
+        Dim font5 As New Font("Arial", 7, FontStyle.Bold)
 
-        Dim Font0 As New Font("Arial", 8)
-        Dim Font1 As New Font("Arial", 10)
-        Dim Font11b As New Font("Arial", 11, FontStyle.Bold)
-        Dim Font18 As New Font("Arial", 10)
-        Dim font16 As New Font("Arial", 16, FontStyle.Bold)
-        Dim font7b As New Font("Arial", 7, FontStyle.Bold)
+        ' The background is drawn first, so all later text and images sit on top of it.
+        e.Graphics.DrawImage(My.Forms.ArcImg.PictureBox1.Image, 0, 0, 800, 1200)
 
-        Dim filename As String
-        Dim sql As String
-        Dim IDFATTURA As Int32
-
-        ' The full-page background is drawn first so that all text sits on top of it.
-        e.Graphics.DrawImage(ArcImg.PictureBox1.Image, 0, 0, 800, 1200)
+        Dim Key As Integer
+        Dim sqlquery, myString, Logo As String
+        Dim cmd2 As OleDb.OleDbCommand
+        Dim dr As OleDb.OleDbDataReader
+        Dim dr2 As OleDb.OleDbDataReader
 
 
-        Dim Item As String
+        Dim Talloni As Point
+        Dim Tcentro As Point
+        Dim Tbasso As Point
+        Dim Tdestro As Point
 
-        ' The invoice is found by number, year and numbering series. The series is compared as
-        ' text.
-        sql = "SELECT ID FROM Fatture WHERE (Numero=? AND Anno=? AND Numerazione =?)"
-        cmdSelect1 = New OleDbCommand(sql, objConnection)
-        cmdSelect1.Parameters.AddWithValue("@Numero", CInt(ComboBox7.Text))
-        cmdSelect1.Parameters.AddWithValue("@Anno", CInt(ComboBox1.Text))
-        cmdSelect1.Parameters.AddWithValue("@Numerazione", ComboBox10.Text)
-        dtrRead1 = cmdSelect1.ExecuteReader
-        dtrRead1.Read()
-        IDFATTURA = dtrRead1.Item(0)
+        '----------------------------load key
+        sqlquery = "SELECT ID FROM Fatture WHERE (Numero=? AND Anno=? AND Numerazione =?)"
+        ' OleDb binds "?" placeholders by position, not by name, so the three parameters must stay
+        ' in the order Numero, Anno, Numerazione.
+        cmd2 = New OleDb.OleDbCommand(sqlquery, objConnection)
+        cmd2.Parameters.AddWithValue("@Numero", ComboBox7.Text)
+        cmd2.Parameters.AddWithValue("@Anno", ComboBox1.Text)
+        cmd2.Parameters.AddWithValue("@Numerazione", ComboBox10.Text)
+        dr2 = cmd2.ExecuteReader
+        dr2.Read()
+        ' If no invoice matches, Read returns False and reading dr2(0) fails. Under Resume Next,
+        ' Key then stays 0.
+        Key = CInt(dr2(0))
+        dr2.Close()
+        '--------------------------------
+        myString = "Select * FROM IntestazioneFattura Where Fattura=" & CStr(Key)
+        cmd = New OleDb.OleDbCommand(myString, objConnection)
+        dr = cmd.ExecuteReader
+        dr.Read()
 
-        dtrRead1.Close()
-
-
-        ' IDFATTURA is an Int32, so it is joined into the SQL as a number.
-        sql = "Select * FROM IntestazioneFattura Where Fattura=" & IDFATTURA
-        cmdSelect = New OleDbCommand(sql, objConnection)
-        dtrRead = cmdSelect.ExecuteReader
-        dtrRead.Read()
-
-        ' Header columns are read by position. Column 10 is an image file path.
-        filename = dtrRead(10)
-        ' When the logo file exists, the letterhead goes under it in small bold. Otherwise the
-        ' letterhead is printed alone in larger bold at the top.
-        If File.Exists(filename) Then
-            Dim LogoImg As Image = Image.FromFile(filename)
+        ' Column 10 holds the logo path. If that file exists, the header is printed in small type
+        ' below the logo. Otherwise it is printed in large type at the top of the page.
+        Logo = CStr(dr(10))
+        If IO.File.Exists(Logo) Then
+            Dim LogoImg As Image = Image.FromFile(Logo)
             e.Graphics.DrawImage(LogoImg, 40, 10, 200, 100)
             LogoImg.Dispose()
-
-            Item = dtrRead(1).ToString
-            e.Graphics.DrawString(Item, font7b, Brushes.Black, 40, 111)
-            Item = dtrRead(2).ToString & "   N° " & dtrRead(3).ToString
-            e.Graphics.DrawString(Item, font7b, Brushes.Black, 40, 121)
-            Item = "CAP " & dtrRead(4).ToString & " - " & dtrRead(5).ToString & " - " & dtrRead(6).ToString
-            e.Graphics.DrawString(Item, font7b, Brushes.Black, 40, 131)
-            ' "= "" = False" reads as "is not empty". When both values are present, both are
-            ' printed. When only the CF is empty, only Piva is printed. In all other cases only CF
-            ' is printed, even if it is empty.
-            If dtrRead(7).ToString.ToString.TrimEnd(" "c) = "" = False And dtrRead(8).ToString.ToString.TrimEnd(" "c) = "" = False Then
-                Item = "Piva " & dtrRead(7).ToString & " - CF " & dtrRead(8).ToString
-            ElseIf dtrRead(8).ToString.ToString.TrimEnd(" "c) = "" Then
-                Item = "Piva " & dtrRead(7).ToString
+            Add = (dr(1).ToString)
+            e.Graphics.DrawString(Add, font5, Brushes.Black, 40, 111)
+            Add = dr(2).ToString & "   N° " & dr(3).ToString
+            e.Graphics.DrawString(Add, font5, Brushes.Black, 40, 121)
+            Add = "CAP " & dr(4).ToString & " - " & dr(5).ToString & " - " & dr(6).ToString
+            e.Graphics.DrawString(Add, font5, Brushes.Black, 40, 131)
+            ' When both codes are set, both print. With CF empty only Piva prints, even if Piva is
+            ' empty too. Otherwise only CF prints.
+            If dr(7).ToString <> "" And dr(8).ToString <> "" Then
+                Add = "Piva " & dr(7).ToString & " - CF " & dr(8).ToString
             Else
-                Item = "CF " & dtrRead(8).ToString
+                If dr(8).ToString = "" Then
+                    Add = "Piva " & dr(7).ToString
+                Else
+                    Add = "CF " & dr(8).ToString
+                End If
             End If
-            e.Graphics.DrawString(Item, font7b, Brushes.Black, 40, 141)
-            If dtrRead(9).ToString <> "" Then
-                Item = "Reg. Sanità N° " & dtrRead(9).ToString
-                e.Graphics.DrawString(Item, font7b, Brushes.Black, 40, 151)
+            e.Graphics.DrawString(Add, font5, Brushes.Black, 40, 141)
+            If dr(9).ToString <> "" Then
+                Add = "Reg. Sanità N° " & dr(9).ToString
+                e.Graphics.DrawString(Add, font5, Brushes.Black, 40, 151)
             End If
         Else
-
-            Item = dtrRead(1).ToString
-            e.Graphics.DrawString(Item, Font11b, Brushes.Black, 40, 20)
-            Item = dtrRead(2).ToString & "   N° " & dtrRead(3).ToString
-            e.Graphics.DrawString(Item, Font11b, Brushes.Black, 40, 45)
-            Item = "CAP " & dtrRead(4).ToString & " - " & dtrRead(5).ToString & " - " & dtrRead(6).ToString
-            e.Graphics.DrawString(Item, Font11b, Brushes.Black, 40, 70)
-            If dtrRead(7).ToString.ToString.TrimEnd(" "c) = "" = False And dtrRead(8).ToString.ToString.TrimEnd(" "c) = "" = False Then
-                Item = "Piva " & dtrRead(7).ToString & " - CF " & dtrRead(8).ToString
-            ElseIf dtrRead(8).ToString.ToString.TrimEnd(" "c) = "" Then
-                Item = "Piva " & dtrRead(7).ToString
+            Add = (dr(1).ToString)
+            e.Graphics.DrawString(Add, font10, Brushes.Black, 40, 20)
+            Add = dr(2).ToString & "   N° " & dr(3).ToString
+            e.Graphics.DrawString(Add, font10, Brushes.Black, 40, 45)
+            Add = "CAP " & dr(4).ToString & " - " & dr(5).ToString & " - " & dr(6).ToString
+            e.Graphics.DrawString(Add, font10, Brushes.Black, 40, 70)
+            If dr(7).ToString <> "" And dr(8).ToString <> "" Then
+                Add = "Piva " & dr(7).ToString & " - CF " & dr(8).ToString
             Else
-                Item = "CF " & dtrRead(8).ToString
+                If dr(8).ToString = "" Then
+                    Add = "Piva " & dr(7).ToString
+                Else
+                    Add = "CF " & dr(8).ToString
+                End If
             End If
-            e.Graphics.DrawString(Item, Font11b, Brushes.Black, 40, 95)
-            If dtrRead(9).ToString <> "" Then
-                Item = "Reg. Sanità N° " & dtrRead(9).ToString
-                e.Graphics.DrawString(Item, Font11b, Brushes.Black, 40, 115)
+            e.Graphics.DrawString(Add, font10, Brushes.Black, 40, 95)
+            If dr(9).ToString <> "" Then
+                Add = "Reg. Sanità N° " & dr(9).ToString
+                e.Graphics.DrawString(Add, font10, Brushes.Black, 40, 115)
             End If
-
         End If
 
-        ' The line is printed when column 15 is not blank, and the number shown comes from column
-        ' 12.
-        If dtrRead(15).ToString.TrimEnd(" "c) <> "" Then
-            Item = "REA N° " & dtrRead(12).ToString
-            e.Graphics.DrawString(Item, Font1, Brushes.Black, 40, 135)
+        ' Prints column 12 only when column 15 is not blank after trimming spaces.
+        If dr(15).ToString.TrimEnd(" "c) <> "" Then
+            Add = "REA N° " & dr(12).ToString
+            e.Graphics.DrawString(Add, font9, Brushes.Black, 40, 135)
         End If
-
-
-        dtrRead.Close()
-
-        ' From here any error jumps to L0 and the rest of the page is not drawn. An On Error
-        ' statement also clears Err, so errors skipped above never reach L0.
+        dr.Close()
+        ' From here an error jumps to L0 and skips the rest of the page. That includes setting
+        ' HasMorePages, which then stays False and ends the print job, and closing the connection.
         On Error GoTo L0
-
-        Item = TextBox20.Text & " " & TextBox19.Text & " " & TextBox21.Text
-        e.Graphics.DrawString(Item, Font1, Brushes.Black, 450, 40)
+        'DESTINATARIO
+        Add = TextBox20.Text & " " & TextBox19.Text & " " & TextBox21.Text
+        e.Graphics.DrawString(Add, font9, Brushes.Black, 450, 40)
         If CheckBox3.Checked = True Then
-            Item = "Via " & TextBox4.Text & " N° " & TextBox5.Text
+            Add = "Via " & TextBox4.Text & " N° " & TextBox5.Text
         Else
-            Item = TextBox4.Text & " N° " & TextBox5.Text
+            Add = TextBox4.Text & " N° " & TextBox5.Text
         End If
-        e.Graphics.DrawString(Item, Font1, Brushes.Black, 450, 60)
-        Item = TextBox7.Text & " - " & TextBox3.Text & " (" & TextBox22.Text & ")"
-        e.Graphics.DrawString(Item, Font1, Brushes.Black, 450, 80)
-        Item = TextBox8.Text
-        e.Graphics.DrawString(Item, Font1, Brushes.Black, 505, 175)
-        Item = TextBox9.Text
-        e.Graphics.DrawString(Item, Font0, Brushes.Black, 640, 175)
-        ' The text is turned into a date using the current culture's order of day, month and year.
-        Dim DataConvertita As DateTime = GIORNO & "/" & ComboBox9.Text & "/" & ComboBox1.Text
-        Item = "Fattura"
-        e.Graphics.DrawString(Item, Font1, Brushes.Black, 40, 175)
-        ' Before 2013 the invoice shows number/series. From 2013 on it shows number/year/series,
-        ' right-aligned against x = 210. A single space in ComboBox10 means there is no series.
+        e.Graphics.DrawString(Add, font9, Brushes.Black, 450, 60)
+        Add = TextBox7.Text & " - " & TextBox3.Text & " (" & TextBox22.Text & ")"
+        e.Graphics.DrawString(Add, font9, Brushes.Black, 450, 80)
+        'PIE PAGINA
+        Add = TextBox8.Text
+        e.Graphics.DrawString(Add, font9, Brushes.Black, 505, 175)
+        Add = TextBox9.Text
+        e.Graphics.DrawString(Add, font7, Brushes.Black, 640, 175)
+
+        'TESTATA
+        Dim Password As Date = (CStr(Me.GIORNO) & "/" & ComboBox9.Text & "/" & ComboBox1.Text)
+        Add = "Fattura"
+        e.Graphics.DrawString(Add, font9, Brushes.Black, 40, 175)
+
+        ' Before 2013 the number prints as number/series at a fixed x. From 2013 the year is
+        ' included and the text is right-aligned at 210, 5 px per character, so "15/2014/A" starts
+        ' at 165.
         If Int(ComboBox1.Text) < 2013 Then
+            'old
             If ComboBox10.Text <> " " Then
-                Item = ComboBox7.Text & "/" & ComboBox10.Text
+                Add = ComboBox7.Text & "/" & ComboBox10.Text
             Else
-                Item = ComboBox7.Text
+                Add = ComboBox7.Text
             End If
-            e.Graphics.DrawString(Item, Font1, Brushes.Black, 210, 175)
+            e.Graphics.DrawString(Add, font9, Brushes.Black, 210, 175)
         Else
             If ComboBox10.Text <> " " Then
-                Item = ComboBox7.Text & "/" & ComboBox1.Text & "/" & ComboBox10.Text
+                Add = ComboBox7.Text & "/" & ComboBox1.Text & "/" & ComboBox10.Text
             Else
-                Item = ComboBox7.Text & "/" & ComboBox1.Text
+                Add = ComboBox7.Text & "/" & ComboBox1.Text
             End If
-            e.Graphics.DrawString(Item, Font1, Brushes.Black, 210 - (Item.Length * 5), 175)
+            e.Graphics.DrawString(Add, font9, Brushes.Black, 210 - (Add.Length * 5), 175)
         End If
-        Item = DataConvertita
-        e.Graphics.DrawString(Item, Font1, Brushes.Black, 280, 175)
-        Item = NumPagParziale & "/" & NumPagine
-        e.Graphics.DrawString(Item, Font1, Brushes.Black, 375, 175)
-        Item = ComboBox4.Text
-        e.Graphics.DrawString(Item, Font1, Brushes.Black, 40, 240)
+
+        Add = Password
+        e.Graphics.DrawString(Add, font9, Brushes.Black, 280, 175)
+        Add = NumPagParziale & "/" & NumPagine
+        e.Graphics.DrawString(Add, font9, Brushes.Black, 375, 175)
+
+
+        Add = ComboBox4.Text
+        e.Graphics.DrawString(Add, font9, Brushes.Black, 40, 240)
         If TextBox23.Text <> "" Then
-            Item = "N° sc: " & TextBox23.Text
-            e.Graphics.DrawString(Item, Font1, Brushes.Black, 40, 205)
-        End If
-        If CheckBox4.Checked = True Then
-            Item = "Iva per Cassa"
-            e.Graphics.DrawString(Item, Font1, Brushes.Black, 265, 205)
+            Add = "N° sc: " & TextBox23.Text
+            e.Graphics.DrawString(Add, font9, Brushes.Black, 40, 205)
         End If
 
-        'Iva Esente
+        If CheckBox4.Checked = True Then 'iva per cassa 
+
+            Add = "Iva per Cassa"
+            e.Graphics.DrawString(Add, font9, Brushes.Black, 265, 205)
+        End If
+
         If ComboBox6.Visible = True Then
-            Item = "Iva Esente per " & ComboBox6.Text & " : " & TextBox13.Text
-            e.Graphics.DrawString(Item, Font1, Brushes.Black, 40, 963)
+            Add = "Iva Esente per " & ComboBox6.Text & " : " & TextBox13.Text
+            e.Graphics.DrawString(Add, font9, Brushes.Black, 40, 963)
         End If
-
-        'marcatura
 
         If CheckBox5.Checked = True Then
-            Item = "Prodotto con marcatura"
-            e.Graphics.DrawString(Item, Font1, Brushes.Black, 40, 1010)
-            e.Graphics.DrawImage(PictureBox7.Image, 200, 1000, 50, 30)
-            Dim t1 As New Point(200, 1000)
-            Dim t2 As New Point(250, 1000)
-            Dim t3 As New Point(250, 1030)
-            Dim t4 As New Point(200, 1030)
-            e.Graphics.DrawLine(Pens.Black, t1, t2)
-            e.Graphics.DrawLine(Pens.Black, t2, t3)
-            e.Graphics.DrawLine(Pens.Black, t3, t4)
-            e.Graphics.DrawLine(Pens.Black, t4, t1)
+            Add = "Prodotto con marcatura"
+            e.Graphics.DrawString(Add, font9, Brushes.Black, 40, 1010)
+            ' The rectangle drawn below uses the image's corners, 200,1000 to 250,1030, so it
+            ' frames the image.
+            e.Graphics.DrawImage(Me.PictureBox7.Image, 200, 1000, 50, 30) '50;30
+            Talloni = New Point(200, 1000)
+            Tcentro = New Point(250, 1000)
+            Tbasso = New Point(250, 1030)
+            Tdestro = New Point(200, 1030)
+
+            e.Graphics.DrawLine(Pens.Black, Talloni, Tcentro)
+            e.Graphics.DrawLine(Pens.Black, Tcentro, Tbasso)
+            e.Graphics.DrawLine(Pens.Black, Tbasso, Tdestro)
+            e.Graphics.DrawLine(Pens.Black, Tdestro, Talloni)
         End If
 
-
-        'dalla stringa della descrizione determino quante righe da usare:
-
-        'RigaI indice generale delle righe da stampare
-        'STARTC iniziale da cui si parte
-        'ENDC finale che si raggiunge
-
+        'Print Descrizione Prodotti
         If NumPagParziale >= NumPagine Then
-            'siamo all'ultima pagina (totale o parziale)
+            ' The row window continues from the previous page. Every page but the last takes the
+            ' next 20 rows after the point where the previous page ended, and the last page runs
+            ' to NumeroRighe. With 45 rows the pages hold rows 0–19, 20–39 and 40–44.
             STARTC = ENDC
             ENDC = NumeroRighe
         Else
             STARTC = ENDC
-            ENDC = ENDC + RigheAssegnatePerPagina
+            ENDC = ENDC + 20
         End If
 
-        ' X is the running line index across the whole invoice, not per page. The wrapping branch
-        ' below also advances X, so a wrapped description uses up several slots of this page's
-        ' range.
-        For X = STARTC To ENDC - 1
-
-            ' RIGHEfatte counts the wrapped lines already printed. Once it reaches NumeroRighe,
-            ' later slots draw nothing, but RigaI still moves on.
+        For K = STARTC To ENDC - 1
+            ' This is the same test as RIGHEfatte < NumeroRighe. RIGHEfatte is set to K+1 below,
+            ' so once the last row is drawn no further row is drawn until it is reset at the end
+            ' of the job.
             If RIGHEfatte - 1 < NumeroRighe - 1 Then
-                ' The Y position takes off the lines of earlier pages so each page starts again at
-                ' 280. For example, with 20 lines per page, page 2 and X = 23 give 280 + 575 - 500
-                ' = 355, the fourth slot.
-                e.Graphics.DrawString(DataGridView1.Rows(RigaI).Cells(2).Value, Font1, Brushes.Black, 40, 280 + (X * 25) - ((NumPagParziale - 1) * RigheAssegnatePerPagina * 25))
+                If DataGridView1.Rows(K).Cells(1).Value <> "0" Then
+                    ' Row y restarts at 280 on each page: 280 + K*25, minus 500 for each earlier
+                    ' page. Row 23 on page 2 lands at 280 + 575 - 500 = 355, the fourth slot. The
+                    ' x position is 460 minus 5 px per character of column 1, which roughly
+                    ' right-aligns the text.
+                    e.Graphics.DrawString(DataGridView1.Rows(K).Cells(0).Value & " " & DataGridView1.Rows(K).Cells(1).Value, font9, Brushes.Black, 460 - CInt(DataGridView1.Rows(K).Cells(1).Value.ToString.Length) * 5, 280 + (K * 25) - ((NumPagParziale - 1) * 20 * 25))
+                End If
+                e.Graphics.DrawString(DataGridView1.Rows(K).Cells(2).Value, font9, Brushes.Black, 40, 280 + (K * 25) - ((NumPagParziale - 1) * 20 * 25))
 
-                If DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length < INC Then
-
-                    e.Graphics.DrawString(DataGridView1.Rows(RigaI).Cells(3).Value, Font1, Brushes.Black, 148, 280 + (X * 25) - ((NumPagParziale - 1) * RigheAssegnatePerPagina * 25))
-
-                    ' An amount with exactly one comma already has decimals, so it gets no suffix
-                    ' and is shifted right by 20. An amount with no comma gets ",00". Amounts are
-                    ' roughly right-aligned by taking 5 px per character, measured before the
-                    ' suffix is added.
-                    If UBound(Split(DataGridView1.Rows(RigaI).Cells(4).Value.ToString, ",")) = 1 Then
-                        INC2 = 20
-                        filtro = ""
-                    Else
-                        INC2 = 0
-                        filtro = ",00"
-                    End If
-                    ' Only the exact text "0,00" is left blank. Any other zero form is printed.
-                    If DataGridView1.Rows(RigaI).Cells(4).Value <> "0,00" Then
-                        e.Graphics.DrawString(DataGridView1.Rows(RigaI).Cells(4).Value & filtro, Font1, Brushes.Black, 580 - (Int(DataGridView1.Rows(RigaI).Cells(4).Value.ToString.Length) * 5) + INC2, 280 + (X * 25) - ((NumPagParziale - 1) * RigheAssegnatePerPagina * 25))
-                    End If
-
-                    If UBound(Split(DataGridView1.Rows(RigaI).Cells(5).Value.ToString, ",")) = 1 Then
-                        INC2 = 20
-                        filtro = ""
-                    Else
-                        INC2 = 0
-                        filtro = ",00"
-                    End If
-                    If DataGridView1.Rows(RigaI).Cells(5).Value <> "0,00" Then
-                        e.Graphics.DrawString(DataGridView1.Rows(RigaI).Cells(5).Value & filtro, Font1, Brushes.Black, 700 - (Int(DataGridView1.Rows(RigaI).Cells(5).Value.ToString.Length) * 5) + INC2, 280 + (X * 25) - ((NumPagParziale - 1) * RigheAssegnatePerPagina * 25))
-                    End If
-                    RIGHEfatte = RIGHEfatte + 1
-
+                If DataGridView1.Rows(K).Cells(3).Value.ToString.Length > 36 Then
+                    e.Graphics.DrawString(DataGridView1.Rows(K).Cells(3).Value, font7, Brushes.Black, 148, 280 + (K * 25) - ((NumPagParziale - 1) * 20 * 25))
                 Else
-                    Dim righeOcc, RES As Integer
-                    ' This line count must match the one used for paging at the end of the method,
-                    ' where 7 * 5 is the same 35 as INC. A description of 80 characters
-                    ' takes (80 - 1) \ 35 + 1 = 3 lines.
-                    righeOcc = (DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length - 1) \ INC + 1
-                    RES = 0
-                    ' Each chunk holds INC characters, and only the last chunk holds the
-                    ' remainder. For 80 characters the chunks are 0-34 and 35-69, then RES = 80 -
-                    ' 70 = 10 characters from 70. X moves down after each full chunk, so the
-                    ' amounts land on the last description line.
-                    For H = 0 To righeOcc - 1
-                        If DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length > (H + 1) * INC Then
-                            RES = INC
-                            e.Graphics.DrawString(DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Substring(INC * H, RES), Font1, Brushes.Black, 148, 280 + (X * 25) - ((NumPagParziale - 1) * RigheAssegnatePerPagina * 25))
-                            X = X + 1
-                        Else
-                            RES = DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length - (H * INC)
-                            e.Graphics.DrawString(DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Substring(INC * H, RES), Font1, Brushes.Black, 148, 280 + (X * 25) - ((NumPagParziale - 1) * RigheAssegnatePerPagina * 25))
-                        End If
-                    Next
-                    RIGHEfatte = RIGHEfatte + righeOcc
+                    e.Graphics.DrawString(DataGridView1.Rows(K).Cells(3).Value, font9, Brushes.Black, 148, 280 + (K * 25) - ((NumPagParziale - 1) * 20 * 25))
+                End If
+                ' Exactly one comma means the value already has decimals, and it is pushed 20 px
+                ' right. Otherwise ",00" is appended with no shift. So "12" prints as "12,00" at
+                ' 580 - 10 = 570, and "12,50" prints at 580 - 25 + 20 = 575, close to the same
+                ' right edge.
+                If UBound(Microsoft.VisualBasic.Split(DataGridView1.Rows(K).Cells(4).Value.ToString, ",")) = 1 Then
+                    Rx = 20 : Add = ""
+                Else
+                    Rx = 0 : Add = ",00"
 
-                    If UBound(Split(DataGridView1.Rows(RigaI).Cells(4).Value.ToString, ",")) = 1 Then
-                        INC2 = 20
-                        filtro = ""
-                    Else
-                        INC2 = 0
-                        filtro = ",00"
-                    End If
-                    If DataGridView1.Rows(RigaI).Cells(4).Value <> "0,00" Then
-                        e.Graphics.DrawString(DataGridView1.Rows(RigaI).Cells(4).Value & filtro, Font1, Brushes.Black, 580 - (Int(DataGridView1.Rows(RigaI).Cells(4).Value.ToString.Length) * 5) + INC2, 280 + (X * 25) - ((NumPagParziale - 1) * RigheAssegnatePerPagina * 25))
-                    End If
-                    If UBound(Split(DataGridView1.Rows(RigaI).Cells(5).Value.ToString, ",")) = 1 Then
-                        INC2 = 20
-                        filtro = ""
-                    Else
-                        INC2 = 0
-                        filtro = ",00"
-                    End If
-                    If DataGridView1.Rows(RigaI).Cells(5).Value <> "0,00" Then
-                        e.Graphics.DrawString(DataGridView1.Rows(RigaI).Cells(5).Value & filtro, Font1, Brushes.Black, 700 - (Int(DataGridView1.Rows(RigaI).Cells(5).Value.ToString.Length) * 5) + INC2, 280 + (X * 25) - ((NumPagParziale - 1) * RigheAssegnatePerPagina * 25))
-                    End If
+                End If
+                ' Only amounts written exactly "0,00" are left blank. Other spellings of zero
+                ' still print.
+                If DataGridView1.Rows(K).Cells(4).Value <> "0,00" Then
+                    e.Graphics.DrawString(DataGridView1.Rows(K).Cells(4).Value & Add, font9, Brushes.Black, 580 - (CInt(DataGridView1.Rows(K).Cells(4).Value.ToString.Length) * 5) + Rx, 280 + (K * 25) - ((NumPagParziale - 1) * 20 * 25))
                 End If
 
-                ' Cells 0 and 1 are printed together only when cell 1 is not "0", right-aligned
-                ' against x = 460.
-                If DataGridView1.Rows(RigaI).Cells(1).Value <> "0" Then
-                    e.Graphics.DrawString(DataGridView1.Rows(RigaI).Cells(0).Value & " " & DataGridView1.Rows(RigaI).Cells(1).Value, Font1, Brushes.Black, 460 - Int(DataGridView1.Rows(RigaI).Cells(1).Value.ToString.Length) * 5, 280 + (X * 25) - ((NumPagParziale - 1) * RigheAssegnatePerPagina * 25))
+                If UBound(Microsoft.VisualBasic.Split(DataGridView1.Rows(K).Cells(5).Value.ToString, ",")) = 1 Then
+                    Rx = 20 : Add = ""
+                Else
+                    Rx = 0 : Add = ",00"
+
                 End If
+                If DataGridView1.Rows(K).Cells(5).Value <> "0,00" Then
+                    e.Graphics.DrawString(DataGridView1.Rows(K).Cells(5).Value & Add, font9, Brushes.Black, 700 - (CInt(DataGridView1.Rows(K).Cells(5).Value.ToString.Length) * 5) + Rx, 280 + (K * 25) - ((NumPagParziale - 1) * 20 * 25))
+                End If
+
+                RIGHEfatte = K + 1 'aggiunto 28-01-2014
+
             End If
-            RigaI = RigaI + 1
         Next
 
+        Dim DOUBLEdb As Double
+        Dim IVA1tot, IVA2tot, IVA3tot, IVA4tot As Double
+        Dim TotC1 As Double
+        Dim TotC2 As Double
+        Dim TotC3 As Double
+        Dim TotC4 As Double
+        Dim TotF1 As Double
+        Dim TotF2 As Double
+        Dim TotF3 As Double
+        Dim TotF4 As Double
+        Dim Tot As Double
+        Dim DBstr As String
+        Dim IMPOstr As String
+        Dim ivap As Double
+        Dim IVAPstr As String
+        Dim Imponibile As Object
+
         If NumPagParziale >= NumPagine Then
-
-            Dim TOTIVA1 As Double = 0
-            Dim TOTIVA2 As Double = 0
-            Dim TOTIVA3 As Double = 0
-            Dim TOTIVA4 As Double = 0
-            Dim iva1 As Double = 0
-            Dim iva2 As Double = 0
-            Dim iva3 As Double = 0
-            Dim iva4 As Double = 0
-            Dim TOTNET1 As Double = 0
-            Dim TOTNET2 As Double = 0
-            Dim TOTNET3 As Double = 0
-            Dim TOTNET4 As Double = 0
-            Dim TOTNETX As Double = 0
-            Dim TOTFATT, TOTIVAFATTSTR As Object
-            Dim TOTFATTSTR, TOTIVAFATT As Double
-            Dim FILTROIVADISCOUNTED As String = ""
-            Dim FILTROIVA As String = ""
-
-
-            ' Rows are grouped by the rate text in cell 6, matched against FIVA1 to FIVA4. Cell 5
-            ' adds to TOTIVAn and cell 7 adds to TOTNETn. A row with any other rate adds only to
-            ' TOTNETX. With no rows, the rate summary is not drawn.
-            For k2 = 0 To DataGridView1.RowCount - 1
-                Select Case DataGridView1.Rows(k2).Cells(6).Value.ToString
+            IVA1tot = 0 : IVA2tot = 0 : IVA3tot = 0 : IVA4tot = 0
+            TotC1 = 0 : TotC2 = 0 : TotC3 = 0 : TotC4 = 0
+            Tot = 0 : TotF1 = 0 : TotF2 = 0 : TotF3 = 0 : TotF4 = 0
+            IMPOstr = "" : IVAPstr = ""
+            ' Sums every grid row, not only this page's rows. Column 5 goes into the taxable total
+            ' and column 7 into TotF of the rate whose FIVA value matches the text of column 6.
+            ' Rows with any other code count toward no rate.
+            For R = 0 To DataGridView1.RowCount - 1
+                ' Iva 1
+                Select Case DataGridView1.Rows(R).Cells(6).Value.ToString
                     Case FIVA1
-                        TOTIVA1 = TOTIVA1 + DataGridView1.Rows(k2).Cells(5).Value
-                        TOTNET1 = TOTNET1 + DataGridView1.Rows(k2).Cells(7).Value
+                        IVA1tot = IVA1tot + DataGridView1.Rows(R).Cells(5).Value
+                        TotF1 = TotF1 + DataGridView1.Rows(R).Cells(7).Value
                     Case FIVA2
-                        TOTIVA2 = TOTIVA2 + DataGridView1.Rows(k2).Cells(5).Value
-                        TOTNET2 = TOTNET2 + DataGridView1.Rows(k2).Cells(7).Value
+                        ' Iva 2
+                        IVA2tot = IVA2tot + DataGridView1.Rows(R).Cells(5).Value
+                        TotF2 = TotF2 + DataGridView1.Rows(R).Cells(7).Value
                     Case FIVA3
-                        TOTIVA3 = TOTIVA3 + DataGridView1.Rows(k2).Cells(5).Value
-                        TOTNET3 = TOTNET3 + DataGridView1.Rows(k2).Cells(7).Value
+                        ' Iva 3
+                        IVA3tot = IVA3tot + DataGridView1.Rows(R).Cells(5).Value
+                        TotF3 = TotF3 + DataGridView1.Rows(R).Cells(7).Value
                     Case FIVA4
-                        TOTIVA4 = TOTIVA4 + DataGridView1.Rows(k2).Cells(5).Value
-                        TOTNET4 = TOTNET4 + DataGridView1.Rows(k2).Cells(7).Value
+                        ' Iva 4
+                        IVA4tot = IVA4tot + DataGridView1.Rows(R).Cells(5).Value
+                        TotF4 = TotF4 + DataGridView1.Rows(R).Cells(7).Value
                 End Select
-                TOTNETX = TOTNETX + DataGridView1.Rows(k2).Cells(7).Value
-                ' The band summary is drawn only after the last row, once all four sums are
-                ' complete.
-                If k2 = DataGridView1.RowCount - 1 Then
+
+                Tot = Tot + DataGridView1.Rows(R).Cells(7).Value
+                '-------------------------------------------------
 
 
-                    ' This keeps the text up to one digit after the comma, for example "123,45"
-                    ' becomes "123,4". The length of this cut text, not of the full value, sets
-                    ' the X offset.
-                    FILTROIVADISCOUNTED = TOTIVA1.ToString.Substring(0, TOTIVA1.ToString.IndexOf(",") + 2)
 
-                    If Not UBound(Split(TOTIVA1, ",")) = 1 Then
-                        INC2 = 0
-                        filtro = ",00"
-                    Else
-                        If (TOTIVA1.ToString.LastIndexOf(",") = TOTIVA1.ToString.Length - 2) Then
-                            INC2 = 10
-                            filtro = "0"
-                        ElseIf FILTROIVADISCOUNTED.LastIndexOf(",") = FILTROIVADISCOUNTED.Length - 1 Then
-                            INC2 = 20
-                            filtro = "00"
+                If R = ENDC - 1 Then
+                    'IVA 1
+                    IMPOstr = (IVA1tot).ToString.Substring(0, (IVA1tot).ToString.IndexOf(",") + 2)
+                    ' The VAT band is drawn once, inside the loop, when R reaches the last row of
+                    ' the last page, where ENDC equals NumeroRighe. By then every row has been
+                    ' summed. A value with no comma gets ",00" appended and no shift, so 12 prints
+                    ' as 12,00.
+                    If UBound(Microsoft.VisualBasic.Split(IVA1tot, ",")) = 1 Then
+                        If IVA1tot.ToString.LastIndexOf(",") = IVA1tot.ToString.Length - 2 Then
+                            Rx = 10 : Add = "0"
                         Else
-                            filtro = ""
+                            If IMPOstr.LastIndexOf(",") = IMPOstr.Length - 1 Then
+                                Rx = 20 : Add = "00"
+                            Else
+                                Add = ""
+                            End If
                         End If
-                    End If
-                    ' Only the first band also prints the exemption reason from ComboBox6.
-                    e.Graphics.DrawString(FIVA1 & "% " & ComboBox6.Text, Font1, Brushes.Black, 54, 873)
-                    e.Graphics.DrawString(TOTIVA1 & filtro, Font1, Brushes.Black, 210 - (Int(FILTROIVADISCOUNTED.ToString.Length) * 5) + INC2, 873)
-                    INC2 = 0
 
-                    ' VAT for a band = (cell 5 total - cell 7 total) / 100 * rate, rounded to 2
-                    ' decimals with halves away from zero. A base of 0,125 rounds to 0,13. The
-                    ' rate for the first band is read from Principale.IVA1.Text, not from FIVA1.
-                    iva1 = ((TOTIVA1 - TOTNET1) / 100 * Principale.IVA1.Text)
-                    iva1 = Math.Round(iva1, 2, MidpointRounding.AwayFromZero)
-                    FILTROIVA = iva1.ToString.Substring(0, iva1.ToString.IndexOf(",") + 2)
-
-                    If Not UBound(Split(iva1, ",")) = 1 Then
-                        INC2 = 0
-                        filtro = ",00"
                     Else
-                        If iva1.ToString.LastIndexOf(",") = iva1.ToString.Length - 2 Then
-                            INC2 = 10
-                            filtro = "0"
-                        ElseIf FILTROIVA.LastIndexOf(",") = FILTROIVA.Length - 1 Then
-                            INC2 = 20
-                            filtro = "00"
-                        Else
-                            filtro = ""
-                        End If
-                    End If
-                    e.Graphics.DrawString(iva1 & filtro, Font1, Brushes.Black, 300 - (Int(iva1.ToString.Length) * 5) + INC2, 873)
-
-                    FILTROIVADISCOUNTED = TOTIVA2.ToString.Substring(0, TOTIVA2.ToString.IndexOf(",") + 2)
-
-                    If Not UBound(Split(TOTIVA2, ",")) = 1 Then
-                        INC2 = 0
-                        filtro = ",00"
-                    Else
-                        If (TOTIVA2.ToString.LastIndexOf(",") = TOTIVA2.ToString.Length - 2) Then
-                            INC2 = 10
-                            filtro = "0"
-                        ElseIf FILTROIVADISCOUNTED.LastIndexOf(",") = FILTROIVADISCOUNTED.Length - 1 Then
-                            INC2 = 20
-                            filtro = "00"
-                        Else
-                            filtro = ""
-                        End If
-                    End If
-                    e.Graphics.DrawString(FIVA2 & "%", Font1, Brushes.Black, 97, 895)
-                    e.Graphics.DrawString(TOTIVA2 & filtro, Font1, Brushes.Black, 210 - (Int(FILTROIVADISCOUNTED.ToString.Length) * 5) + INC2, 895)
-
-
-                    iva2 = ((TOTIVA2 - TOTNET2) / 100 * FIVA2)
-                    iva2 = Math.Round(iva2, 2, MidpointRounding.AwayFromZero)
-
-                    FILTROIVA = iva2.ToString.Substring(0, iva2.ToString.IndexOf(",") + 2)
-
-                    If Not UBound(Split(iva2, ",")) = 1 Then
-                        INC2 = 0
-                        filtro = ",00"
-                    Else
-                        If (iva2.ToString.LastIndexOf(",") = iva2.ToString.Length - 2) Then
-                            INC2 = 10
-                            filtro = "0"
-                        ElseIf FILTROIVA.LastIndexOf(",") = FILTROIVA.Length - 1 Then
-                            INC2 = 20
-                            filtro = "00"
-                        Else
-                            filtro = ""
-                        End If
-                    End If
-                    e.Graphics.DrawString(iva2 & filtro, Font1, Brushes.Black, 300 - (Int(FILTROIVA.ToString.Length) * 5) + INC2, 895)
-
-                    FILTROIVADISCOUNTED = TOTIVA3.ToString.Substring(0, TOTIVA3.ToString.IndexOf(",") + 2)
-
-                    If Not UBound(Split(TOTIVA3, ",")) = 1 Then
-                        INC2 = 0
-                        filtro = ",00"
-                    Else
-                        If TOTIVA3.ToString.LastIndexOf(",") = TOTIVA3.ToString.Length - 2 Then
-                            INC2 = 10
-                            filtro = "0"
-                        ElseIf FILTROIVADISCOUNTED.LastIndexOf(",") = FILTROIVADISCOUNTED.Length - 1 Then
-                            INC2 = 20
-                            filtro = "00"
-                        Else
-                            filtro = ""
-                        End If
-                    End If
-                    e.Graphics.DrawString(FIVA3 & "%", Font1, Brushes.Black, 90, 917)
-                    e.Graphics.DrawString(TOTIVA3 & filtro, Font1, Brushes.Black, 210 - (Int(FILTROIVADISCOUNTED.ToString.Length) * 5) + INC2, 917)
-
-
-                    iva3 = ((TOTIVA3 - TOTNET3) / 100 * FIVA3)
-                    iva3 = Math.Round(iva3, 2, MidpointRounding.AwayFromZero)
-
-                    FILTROIVA = iva3.ToString.Substring(0, iva3.ToString.IndexOf(",") + 2)
-
-                    If Not UBound(Split(iva3, ",")) = 1 Then
-                        INC2 = 0
-                        filtro = ",00"
-                    Else
-                        If iva3.ToString.LastIndexOf(",") = iva3.ToString.Length - 2 Then
-                            INC2 = 10
-                            filtro = "0"
-                        ElseIf FILTROIVA.LastIndexOf(",") = FILTROIVA.Length - 1 Then
-                            INC2 = 20
-                            filtro = "00"
-                        Else
-                            filtro = ""
-                        End If
+                        Rx = 0 : Add = ",00"
                     End If
 
-                    e.Graphics.DrawString(iva3 & filtro, Font1, Brushes.Black, 300 - (Int(FILTROIVA.ToString.Length) * 5) + INC2, 917)
+                    e.Graphics.DrawString(FIVA1 & "% " & ComboBox6.Text, font9, Brushes.Black, 54, 873)
+                    e.Graphics.DrawString(IVA1tot & Add, font9, Brushes.Black, 210 - (CInt(IMPOstr.ToString.Length) * 5) + Rx, 873)
+                    Rx = 0
+                    ' Tax per rate is (taxable total minus column-7 total) / 100 × rate. The first
+                    ' rate is read from Principale.IVA1.Text and the others from FIVA2 to FIVA4. A
+                    ' base of 200, a column-7 total of 0 and a rate of 10 give 20.
+                    TotC1 = ((IVA1tot - TotF1) / 100) * Principale.IVA1.Text
 
-                    FILTROIVADISCOUNTED = TOTIVA4.ToString.Substring(0, TOTIVA4.ToString.IndexOf(",") + 2)
+                    ' AwayFromZero rounds midpoints away from zero: 0,125 becomes 0,13 and -0,125
+                    ' becomes -0,13. Banker's rounding would give 0,12.
+                    TotC1 = Round(TotC1, 2, MidpointRounding.AwayFromZero)
+                    IVAPstr = (TotC1).ToString.Substring(0, (TotC1).ToString.IndexOf(",") + 2)
 
-                    If Not UBound(Split(FILTROIVADISCOUNTED, ",")) = 1 Then
-                        INC2 = 0
-                        filtro = ",00"
-                    Else
-                        If TOTIVA4.ToString.LastIndexOf(",") = TOTIVA4.ToString.Length - 2 Then
-                            INC2 = 10
-                            filtro = "0"
-                        ElseIf FILTROIVADISCOUNTED.LastIndexOf(",") = FILTROIVADISCOUNTED.Length - 1 Then
-                            INC2 = 20
-                            filtro = "00"
+                    If UBound(Microsoft.VisualBasic.Split(TotC1, ",")) = 1 Then
+                        If TotC1.ToString.LastIndexOf(",") = TotC1.ToString.Length - 2 Then
+                            Rx = 10 : Add = "0"
                         Else
-                            filtro = ""
+                            If IVAPstr.LastIndexOf(",") = IVAPstr.Length - 1 Then
+                                Rx = 20 : Add = "00"
+                            Else
+                                Add = ""
+                            End If
                         End If
-                    End If
-                    e.Graphics.DrawString(FIVA4 & "%", Font1, Brushes.Black, 90, 939)
-                    e.Graphics.DrawString(TOTIVA4 & filtro, Font1, Brushes.Black, 210 - (Int(FILTROIVADISCOUNTED.ToString.Length) * 5) + INC2, 939)
-
-
-                    iva4 = ((TOTIVA4 - TOTNET4) / 100 * FIVA4)
-                    iva4 = Math.Round(iva4, 2, MidpointRounding.AwayFromZero)
-
-                    FILTROIVA = iva4.ToString.Substring(0, iva4.ToString.IndexOf(",") + 2)
-
-                    If Not UBound(Split(iva4, ",")) = 1 Then
-                        INC2 = 0
-                        filtro = ",00"
                     Else
-                        If iva4.ToString.LastIndexOf(",") = iva4.ToString.Length - 2 Then
-                            INC2 = 10
-                            filtro = "0"
-                        ElseIf FILTROIVA.LastIndexOf(",") = FILTROIVA.Length - 1 Then
-                            INC2 = 20
-                            filtro = "00"
-                        Else
-                            filtro = ""
-                        End If
+                        Rx = 0 : Add = ",00"
                     End If
 
-                    e.Graphics.DrawString(iva4 & filtro, Font1, Brushes.Black, 300 - (Int(FILTROIVA.ToString.Length) * 5) + INC2, 939)
+
+                    e.Graphics.DrawString(TotC1 & Add, font9, Brushes.Black, 300 - CInt((TotC1).ToString.Length) * 5 + Rx, 873)
+
+                    'fine iva 1
+                    'inizio iva 2
+                    DBstr = (IVA2tot).ToString.Substring(0, (IVA2tot).ToString.IndexOf(",") + 2)
+
+                    If UBound(Microsoft.VisualBasic.Split(IVA2tot, ",")) = 1 Then
+                        If IVA2tot.ToString.LastIndexOf(",") = IVA2tot.ToString.Length - 2 Then
+                            Rx = 10 : Add = "0"
+                        Else
+                            If DBstr.LastIndexOf(",") = DBstr.Length - 1 Then
+                                Rx = 20 : Add = "00"
+                            Else
+                                Add = ""
+                            End If
+                        End If
+                    Else
+                        Rx = 0 : Add = ",00"
+                    End If
+
+
+                    e.Graphics.DrawString(FIVA2 & "%", font9, Brushes.Black, 97, 895)
+
+                    e.Graphics.DrawString(IVA2tot & Add, font9, Brushes.Black, 210 - (CInt(DBstr.ToString.Length) * 5) + Rx, 895)
+
+                    TotC2 = ((IVA2tot - TotF2) / 100) * FIVA2
+
+                    TotC2 = Round(TotC2, 2, MidpointRounding.AwayFromZero)
+                    IVAPstr = (TotC2).ToString.Substring(0, (TotC2).ToString.IndexOf(",") + 2)
+
+
+                    If UBound(Microsoft.VisualBasic.Split(TotC2, ",")) = 1 Then
+                        If TotC2.ToString.LastIndexOf(",") = TotC2.ToString.Length - 2 Then
+                            Rx = 10 : Add = "0"
+                        Else
+                            If IVAPstr.LastIndexOf(",") = IVAPstr.Length - 1 Then
+                                Rx = 20 : Add = "00"
+                            Else
+                                Add = ""
+                            End If
+                        End If
+                    Else
+                        Rx = 0 : Add = ",00"
+                    End If
+
+                    e.Graphics.DrawString(TotC2 & Add, font9, Brushes.Black, 300 - CInt((IVAPstr).ToString.Length) * 5 + Rx, 895)
+                    'fine iva 2
+                    'inizio iva 3
+                    IMPOstr = ((IVA3tot).ToString.Substring(0, (IVA3tot).ToString.IndexOf(",") + 2))
+                    If UBound(Microsoft.VisualBasic.Split(IVA3tot, ",")) = 1 Then
+                        If IVA3tot.ToString.LastIndexOf(",") = IVA3tot.ToString.Length - 2 Then
+                            Rx = 10 : Add = "0"
+                        Else
+                            If IMPOstr.LastIndexOf(",") = IMPOstr.Length - 1 Then
+                                Rx = 20 : Add = "00"
+                            Else
+                                Add = ""
+                            End If
+                        End If
+                    Else
+                        Rx = 0 : Add = ",00"
+                    End If
+
+
+                    e.Graphics.DrawString(FIVA3 & "%", font9, Brushes.Black, 90, 917)
+                    e.Graphics.DrawString(IVA3tot & Add, font9, Brushes.Black, 210 - (CInt(IMPOstr.ToString.Length) * 5) + Rx, 917)
+
+                    TotC3 = ((IVA3tot - TotF3) / 100) * FIVA3
+
+                    TotC3 = Round(TotC3, 2, MidpointRounding.AwayFromZero)
+
+                    IVAPstr = ((TotC3).ToString.Substring(0, (TotC3).ToString.IndexOf(",") + 2))
+                    If UBound(Microsoft.VisualBasic.Split(TotC3, ",")) = 1 Then
+                        If TotC3.ToString.LastIndexOf(",") = TotC3.ToString.Length - 2 Then
+                            Rx = 10 : Add = "0"
+                        Else
+                            If IVAPstr.LastIndexOf(",") = IVAPstr.Length - 1 Then
+                                Rx = 20 : Add = "00"
+                            Else
+                                Add = ""
+                            End If
+                        End If
+                    Else
+                        Rx = 0 : Add = ",00"
+                    End If
+
+                    e.Graphics.DrawString(TotC3 & Add, font9, Brushes.Black, 300 - CInt((IVAPstr).ToString.Length) * 5 + Rx, 917)
+                    'fine IVA 3
+                    'inizio IVA 4
+                    DBstr = ((IVA4tot).ToString.Substring(0, (IVA4tot).ToString.IndexOf(",") + 2))
+                    If UBound(Microsoft.VisualBasic.Split(DBstr, ",")) = 1 Then
+                        If IVA4tot.ToString.LastIndexOf(",") = IVA4tot.ToString.Length - 2 Then
+                            Rx = 10 : Add = "0"
+                        Else
+                            If DBstr.LastIndexOf(",") = DBstr.Length - 1 Then
+                                Rx = 20 : Add = "00"
+                            Else
+                                Add = ""
+                            End If
+                        End If
+                    Else
+                        Rx = 0 : Add = ",00"
+                    End If
+
+
+                    e.Graphics.DrawString(FIVA4 & "%", font9, Brushes.Black, 90, 939)
+                    e.Graphics.DrawString(IVA4tot & Add, font9, Brushes.Black, 210 - (CInt(DBstr.ToString.Length) * 5) + Rx, 939)
+
+
+                    TotC4 = ((IVA4tot - TotF4) / 100) * FIVA4
+
+
+                    TotC4 = Round(TotC4, 2, MidpointRounding.AwayFromZero)
+                    IVAPstr = ((TotC4).ToString.Substring(0, (TotC4).ToString.IndexOf(",") + 2))
+
+                    If UBound(Microsoft.VisualBasic.Split(TotC4, ",")) = 1 Then
+                        If TotC4.ToString.LastIndexOf(",") = TotC4.ToString.Length - 2 Then
+                            Rx = 10 : Add = "0"
+                        Else
+                            If IVAPstr.LastIndexOf(",") = IVAPstr.Length - 1 Then
+                                Rx = 20 : Add = "00"
+                            Else
+                                Add = ""
+                            End If
+                        End If
+                    Else
+                        Rx = 0 : Add = ",00"
+
+                    End If
+
+                    e.Graphics.DrawString(TotC4 & Add, font9, Brushes.Black, 300 - CInt((IVAPstr).ToString.Length) * 5 + Rx, 939)
 
                 End If
 
             Next
 
-            ' This replaces the running total from the row loop with the sum of the four bands
-            ' only.
-            TOTNETX = (TOTNET1 + TOTNET2 + TOTNET3 + TOTNET4)
-            FILTROIVADISCOUNTED = TOTNETX.ToString.Substring(0, TOTNETX.ToString.IndexOf(",") + 2)
+            '-----------------------------------
 
-            If Not UBound(Split(TOTNETX, ",")) = 1 Then
-                INC2 = 0
-                filtro = ",00"
-            Else
-                If TOTNETX.ToString.LastIndexOf(",") = TOTNETX.ToString.Length - 2 Then
-                    INC2 = 10
-                    filtro = "0"
-                ElseIf FILTROIVADISCOUNTED.LastIndexOf(",") = FILTROIVADISCOUNTED.Length - 1 Then
-                    INC2 = 20
-                    filtro = "00"
+            Tot = TotF1 + TotF2 + TotF3 + TotF4
+            DBstr = ((Tot).ToString.Substring(0, (Tot).ToString.IndexOf(",") + 2))
+            If UBound(Microsoft.VisualBasic.Split(Tot, ",")) = 1 Then
+
+                If Tot.ToString.LastIndexOf(",") = Tot.ToString.Length - 2 Then
+                    Rx = 10 : Add = "0"
                 Else
-                    filtro = ""
-                End If
-            End If
-            e.Graphics.DrawString(TOTNETX & filtro, Font1, Brushes.Black, 250 - (Int(FILTROIVADISCOUNTED.ToString.Length) * 5) + INC2, 807)
-
-            TOTFATT = TOTIVA1 + TOTIVA2 + TOTIVA3 + TOTIVA4
-            FILTROIVADISCOUNTED = TOTFATT.ToString.Substring(0, TOTFATT.ToString.IndexOf(",") + 2)
-
-            If Not UBound(Split(TOTFATT, ",")) = 1 Then
-                INC2 = 0
-                filtro = ",00"
-            Else
-                If TOTFATT.ToString.LastIndexOf(",") = TOTFATT.ToString.Length - 2 Then
-                    INC2 = 10
-                    filtro = "0"
-                ElseIf FILTROIVADISCOUNTED.LastIndexOf(",") = FILTROIVADISCOUNTED.Length - 1 Then
-                    INC2 = 20
-                    filtro = "00"
-                Else
-                    filtro = ""
-                End If
-            End If
-            e.Graphics.DrawString(TOTFATT & filtro, Font1, Brushes.Black, 90 - (Int(FILTROIVADISCOUNTED.ToString.Length) * 5) + INC2, 807)
-
-            ' Multiplying by 1 turns the three charge texts into numbers using the current
-            ' culture. An empty text counts as 0; a non-numeric text raises an error and goes
-            ' to L0.
-            TOTFATTSTR = TOTFATT - TOTNETX + If(TextBox15.Text = "", 0, TextBox15.Text * 1) + If(TextBox16.Text = "", 0, TextBox16.Text * 1) + If(TextBox17.Text = "", 0, TextBox17.Text * 1)
-            FILTROIVADISCOUNTED = TOTFATTSTR.ToString.Substring(0, TOTFATTSTR.ToString.IndexOf(",") + 2)
-
-            If Not UBound(Split(TOTFATTSTR, ",")) = 1 Then
-                INC2 = 0
-                filtro = ",00"
-            Else
-                If TOTFATTSTR.ToString.LastIndexOf(",") = TOTFATTSTR.ToString.Length - 2 Then
-                    INC2 = 10
-                    filtro = "0"
-                ElseIf FILTROIVADISCOUNTED.LastIndexOf(",") = FILTROIVADISCOUNTED.Length - 1 Then
-                    INC2 = 20
-                    filtro = "00"
-                Else
-                    filtro = ""
-                End If
-            End If
-
-            e.Graphics.DrawString(TOTFATTSTR & filtro, Font1, Brushes.Black, 700 - (Int(TOTFATTSTR.ToString.Length) * 5) + INC2, 807)
-
-            TOTIVAFATT = iva1 + iva2 + iva3 + iva4
-            FILTROIVA = TOTIVAFATT.ToString.Substring(0, TOTIVAFATT.ToString.IndexOf(",") + 2)
-
-            If Not UBound(Split(TOTIVAFATT, ",")) = 1 Then
-                INC2 = 0
-                filtro = ",00"
-            Else
-                If TOTIVAFATT.ToString.LastIndexOf(",") = TOTIVAFATT.ToString.Length - 2 Then
-                    INC2 = 10
-                    filtro = "0"
-                ElseIf FILTROIVA.LastIndexOf(",") = FILTROIVA.Length - 1 Then
-                    INC2 = 20
-                    filtro = "00"
-                Else
-                    filtro = ""
-                End If
-            End If
-            e.Graphics.DrawString(TOTIVAFATT & filtro, Font1, Brushes.Black, 595 - (Int(FILTROIVA.ToString.Length) * 5) + INC2, 840)
-
-            TOTIVAFATTSTR = TOTFATTSTR + TOTIVAFATT
-            ' The printed grand total is read from DataGridView3, column 1, row 0.
-            TOTIVAFATTSTR = DataGridView3(1, 0).Value
-
-            If UBound(Split(TOTIVAFATTSTR, ",")) = 1 Then
-                INC2 = 20
-                filtro = ""
-            Else
-                INC2 = 0
-                filtro = ",00"
-            End If
-            e.Graphics.DrawString(TOTIVAFATTSTR & filtro, Font1, Brushes.Black, 700 - (Int(TOTIVAFATTSTR.ToString.Length) * 5) + INC2, 840)
-
-            ' The extra charges are printed as typed at fixed positions. ",00" is added only when
-            ' there is no comma.
-            If UBound(Split(TextBox15.Text, ",")) = 1 Then
-                If TextBox15.Text.LastIndexOf(",") = TextBox15.Text.Length - 2 Then
-                    INC2 = 10
-                    filtro = "0"
-                ElseIf TextBox15.Text.LastIndexOf(",") = TextBox15.Text.Length - 1 Then
-                    INC2 = 20
-                    filtro = "00"
-                Else
-                    filtro = ""
+                    If DBstr.LastIndexOf(",") = DBstr.Length - 1 Then
+                        Rx = 20 : Add = "00"
+                    Else
+                        Add = ""
+                    End If
                 End If
             Else
-                INC2 = 0
-                filtro = ",00"
+                Rx = 0 : Add = ",00"
             End If
-            e.Graphics.DrawString(TextBox15.Text & filtro, Font1, Brushes.Black, 100, 840)
 
-            If UBound(Split(TextBox16.Text, ",")) = 1 Then
-                If TextBox16.Text.LastIndexOf(",") = TextBox16.Text.Length - 2 Then
-                    INC2 = 10
-                    filtro = "0"
-                ElseIf TextBox16.Text.LastIndexOf(",") = TextBox16.Text.Length - 1 Then
-                    INC2 = 20
-                    filtro = "00"
+            e.Graphics.DrawString(Tot & Add, font9, Brushes.Black, 250 - CInt((DBstr).ToString.Length) * 5 + Rx, 807) 'Totale documento
+
+            Imponibile = IVA1tot + IVA2tot + IVA3tot + IVA4tot
+
+            IMPOstr = ((Imponibile).ToString.Substring(0, (Imponibile).ToString.IndexOf(",") + 2))
+
+            If UBound(Microsoft.VisualBasic.Split(Imponibile, ",")) = 1 Then
+                If Imponibile.ToString.LastIndexOf(",") = Imponibile.ToString.Length - 2 Then
+                    Rx = 10 : Add = "0"
                 Else
-                    filtro = ""
+                    If IMPOstr.LastIndexOf(",") = IMPOstr.Length - 1 Then
+                        Rx = 20 : Add = "00"
+                    Else
+                        Add = ""
+                    End If
                 End If
             Else
-                INC2 = 0
-                filtro = ",00"
+                Rx = 0 : Add = ",00"
             End If
-            e.Graphics.DrawString(TextBox16.Text & filtro, Font1, Brushes.Black, 250, 840)
 
-            If UBound(Split(TextBox17.Text, ",")) = 1 Then
-                If TextBox17.Text.LastIndexOf(",") = TextBox17.Text.Length - 2 Then
-                    INC2 = 10
-                    filtro = "0"
-                ElseIf TextBox17.Text.LastIndexOf(",") = TextBox17.Text.Length - 1 Then
-                    INC2 = 20
-                    filtro = "00"
+            e.Graphics.DrawString(Imponibile & Add, font9, Brushes.Black, 90 - CInt((IMPOstr).ToString.Length) * 5 + Rx, 807) 'imponibile
+
+            ' Multiplying the text boxes by 1 forces numeric conversion. An empty box counts as 0;
+            ' a non-numeric box raises an error and sends the page to L0 before the totals are
+            ' finished. Example: a taxable total of 100, a column-7 total of 10 and boxes of 1, 2
+            ' and 3 give 96.
+            DOUBLEdb = Imponibile - Tot + If(TextBox15.Text = "", 0, TextBox15.Text * 1) + If(TextBox16.Text = "", 0, TextBox16.Text * 1) + If(TextBox17.Text = "", 0, TextBox17.Text * 1)
+
+            IVAPstr = ((DOUBLEdb).ToString.Substring(0, (DOUBLEdb).ToString.IndexOf(",") + 2))
+
+            If UBound(Microsoft.VisualBasic.Split(DOUBLEdb, ",")) = 1 Then
+                If DOUBLEdb.ToString.LastIndexOf(",") = DOUBLEdb.ToString.Length - 2 Then
+                    Rx = 10 : Add = "0"
                 Else
-                    filtro = ""
+                    If IVAPstr.LastIndexOf(",") = IVAPstr.Length - 1 Then
+                        Rx = 20 : Add = "00"
+                    Else
+                        Add = ""
+                    End If
                 End If
             Else
-                INC2 = 0
-                filtro = ",00"
+                Rx = 0 : Add = ",00"
             End If
-            e.Graphics.DrawString(TextBox17.Text & filtro, Font1, Brushes.Black, 430, 840)
 
 
-            ' check if we have more pages !
+            e.Graphics.DrawString(DOUBLEdb & Add, font9, Brushes.Black, 700 - CInt((DOUBLEdb).ToString.Length) * 5 + Rx, 807) 'sconto merce
+
+            'calcolo iva
+            ivap = TotC1 + TotC2 + TotC3 + TotC4
+
+            IVAPstr = ivap.ToString.Substring(0, (ivap).ToString.IndexOf(",") + 2)
+
+
+            If UBound(Microsoft.VisualBasic.Split(ivap, ",")) = 1 Then
+                If ivap.ToString.LastIndexOf(",") = ivap.ToString.Length - 2 Then
+                    Rx = 10 : Add = "0"
+                Else
+                    If IVAPstr.LastIndexOf(",") = IVAPstr.Length - 1 Then
+                        Rx = 20 : Add = "00"
+                    Else
+                        Add = ""
+                    End If
+                End If
+            Else
+                Rx = 0 : Add = ",00"
+            End If
+
+            e.Graphics.DrawString(ivap & Add, font9, Brushes.Black, 595 - CInt(IVAPstr.ToString.Length) * 5 + Rx, 840) 'IVA
+
+            Imponibile = DOUBLEdb + ivap
+            ' The printed grand total comes from DataGridView3 cell (1, 0), not from the sums
+            ' computed here.
+            Imponibile = DataGridView3.Item(1, 0).Value
+            ' In a one-line If, every statement after Then up to Else belongs to Then, so both
+            ' assignments switch together.
+            If UBound(Microsoft.VisualBasic.Split(Imponibile, ",")) = 1 Then Rx = 20 : Add = "" Else Rx = 0 : Add = ",00"
+            e.Graphics.DrawString(Imponibile & Add, font9, Brushes.Black, 700 - (CInt(Imponibile.ToString.Length) * 5) + Rx, 840) 'TOTALE DOC.IVA COMPRESA
+
+            ' The discount boxes get the same decimal padding but are drawn left-aligned at a
+            ' fixed x.
+            If UBound(Microsoft.VisualBasic.Split(CStr(TextBox15.Text), ",")) = 1 Then
+                If CStr(TextBox15.Text).LastIndexOf(",") = CStr(TextBox15.Text).Length - 2 Then
+                    Rx = 10 : Add = "0"
+                Else
+                    If CStr(TextBox15.Text).LastIndexOf(",") = CStr(TextBox15.Text).Length - 1 Then
+                        Rx = 20 : Add = "00"
+
+                    Else
+                        Add = ""
+                    End If
+                End If
+            Else
+                Rx = 0 : Add = ",00"
+            End If
+
+
+            e.Graphics.DrawString(CStr(TextBox15.Text) & Add, font9, Brushes.Black, 100, 840)
+
+            If UBound(Microsoft.VisualBasic.Split(CStr(TextBox16.Text), ",")) = 1 Then
+                If CStr(TextBox16.Text).LastIndexOf(",") = CStr(TextBox16.Text).Length - 2 Then
+                    Rx = 10 : Add = "0"
+                Else
+                    If CStr(TextBox16.Text).LastIndexOf(",") = CStr(TextBox16.Text).Length - 1 Then
+                        Rx = 20 : Add = "00"
+
+                    Else
+                        Add = ""
+                    End If
+                End If
+            Else
+                Rx = 0 : Add = ",00"
+            End If
+
+            e.Graphics.DrawString(CStr(TextBox16.Text) & Add, font9, Brushes.Black, 250, 840)
+
+            If UBound(Microsoft.VisualBasic.Split(CStr(TextBox17.Text), ",")) = 1 Then
+                If CStr(TextBox17.Text).LastIndexOf(",") = CStr(TextBox17.Text).Length - 2 Then
+                    Rx = 10 : Add = "0"
+                Else
+                    If CStr(TextBox17.Text).LastIndexOf(",") = CStr(TextBox17.Text).Length - 1 Then
+                        Rx = 20 : Add = "00"
+
+                    Else
+                        Add = ""
+                    End If
+                End If
+            Else
+                Rx = 0 : Add = ",00"
+            End If
+
+            e.Graphics.DrawString(CStr(TextBox17.Text) & Add, font9, Brushes.Black, 430, 840)
+
+            'fine banda sconti
+
             e.HasMorePages = False
-            ' These resets make the next print job start again at page 1 with the line counters at
-            ' zero.
-            STARTC = 0
-            ENDC = 0
-            NumPagParziale = 1
-            'calcolo le pagine necessarie a stampare le righe di descrizione
-            NumeroRighe = 0
-            For I = 0 To DataGridView1.Rows.Count - 1
-                NumeroRighe = NumeroRighe + ((DataGridView1.Rows(I).Cells(3).Value.ToString.Length - 1) \ (7 * 5)) + 1
-            Next
 
-            ' This rounds the page count up. 40 lines at 20 per page give Int(1 + 2 - 0,01) = 2,
-            ' and 41 lines give Int(1 + 2,05 - 0,01) = 3.
-            NumPagine = Int(1 + (NumeroRighe / RigheAssegnatePerPagina - 0.01))
-            RIGHEfatte = 0
-            RigaI = 0
-
+            ' Resets state so the next print starts at page 1 with row 0. NumeroRighe and
+            ' NumPagine are taken from the grid as it is now.
+            STARTC = 0 : ENDC = 0
+            ' Recomputes the page count for the next print run as Int(1 + rows/20 - 0.01). 40 rows
+            ' give Int(2.99) = 2 pages and 41 rows give Int(3.04) = 3. The 0.01 only affects exact
+            ' multiples of 20, because rows/20 moves in steps of 0.05. An empty grid gives 0
+            ' pages.
+            NumPagParziale = 1 : NumeroRighe = DataGridView1.Rows.Count : NumPagine = Int(1 + ((DataGridView1.Rows.Count / 20) - 0.01)) : RIGHEfatte = 0
 
         Else
-            ' Setting HasMorePages makes the print document raise PrintPage again for the next
-            ' page.
+            ' STARTC and ENDC are kept, so the next call resumes at the following row.
             e.HasMorePages = True
             NumPagParziale = NumPagParziale + 1
+
         End If
 
-        If objConnection.State = ConnectionState.Open Then
-            objConnection.Close()
-        End If
+        ' Reached only when no error occurred. On the L0 path the connection stays as it is.
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
 
-' Normal flow also arrives here, and Err.Number = 0 means the page finished cleanly. On an error,
-' a message is shown and one line is appended to Error.log in the startup folder.
 L0:
-        Font0.Dispose() : Font1.Dispose() : Font11b.Dispose() : Font18.Dispose() : font16.Dispose() : font7b.Dispose()
+        font7.Dispose() : font9.Dispose() : font10.Dispose() : font12.Dispose() : font100.Dispose() : font5.Dispose()
         If Err.Number <> 0 Then
-            MsgBox("Unexpected error" + Err.Number.ToString + " in Form " + Me.Name.ToString + vbCrLf + "Contattare il Fornitore del Software per segnalare l'errore.")
-
-            Dim pathFile As String
-            pathFile = Application.StartupPath & "\Error.log"
-            File.AppendAllText(pathFile, Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - " & "Descrizione Tecnica: " & Err.Description & vbCrLf)
-        Else
-            Exit Sub
+            MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
+            Dim myFile As String = Application.StartupPath & "\" & "Error.log"
+            ' Appends one line per error to Error.log in the application folder, creating the file
+            ' if it is missing.
+            System.IO.File.AppendAllText(myFile, DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
         End If
+
 
     End Sub
 

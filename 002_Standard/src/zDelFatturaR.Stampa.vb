@@ -1,626 +1,577 @@
 Imports MySql.Data.MySqlClient
+Imports System.IO
+Imports System.Web.UI
+Imports System.Web.UI.WebControls
+Imports System.Net.Mail
 Imports System.Drawing.Printing
-Imports System.Drawing
-Imports System
+Imports MySql.Data.Types
+
 
 Partial Public Class zDelFatturaR
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
-    ''' This runs once per printed page. Paging state (STARTC, ENDC, RigaI, RIGHEfatte,
-    ''' NumPagParziale, NumPagine) lives in form fields and carries over between calls. The last
-    ''' page, or an error, resets it for the next print.
+    ''' PrintPage runs once per page. STARTC, ENDC, NumPagParziale, NumPagine, RIGHEfatte and
+    ''' NumeroRighe carry state between calls. The last page resets them so the next print starts
+    ''' again at page 1.
     ''' </summary>
-    Private Sub PrintDocument1_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument1.PrintPage
-        ' Until the next On Error, a failure here is ignored, such as a missing background
-        ' image. The page still prints without it.
+    Private Sub PrintDocument2_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument2.PrintPage
+        ' Until On Error GoTo L0 takes over, any failure while opening the connection or drawing
+        ' the background is skipped silently and drawing goes on.
         On Error Resume Next
+        Dim kk As New MySqlCommand 'variabile per la connessione al db
 
-        Dim cnn As New MySqlCommand
-        ' The connection is closed at the end of every page, so it must be reopened on each
-        ' call.
-        If objConnection.State = ConnectionState.Closed Then objConnection.Open()
-        cnn.Connection = objConnection
+        ' The connection is opened here and closed again at the end of every successful page.
+        If objConnection.State = ConnectionState.Closed Then
+            objConnection.Open()
+        End If
+        kk.Connection = objConnection
+        Dim X As Integer = 0
+        Dim y As String
 
-        Dim I, X As Integer
-        Dim Y As String
-        Dim NF As New Font("Arial", 8)
-        Dim NT As New Font("Arial", 10)
-        Dim NS As New Font("Arial", 11, FontStyle.Bold)
-        Dim NR As New Font("Arial", 10)
-        Dim NTit As New Font("Arial", 16, FontStyle.Bold)
-        Dim NIva As New Font("Arial", 7, FontStyle.Bold)
-        Dim RS2 As MySqlDataReader
-        Dim CMD2 As MySqlCommand
-        Dim IDFattura As Integer
+        Dim FONT8 As New Font("Arial", 8)
+        Dim FONT10 As New Font("Arial", 10)
+        Dim FONT11B As New Font("Arial", 11, FontStyle.Bold)
+        Dim FONT11 As New Font("Arial", 10)
+        Dim FONT16B As New Font("Arial", 16, FontStyle.Bold)
+        Dim FONT7B As New Font("Arial", 7, FontStyle.Bold)
+
         e.Graphics.DrawImage(ArcImg.PictureBox1.Image, 0, 0, 800, 1200)
 
-        ' From here on, any error jumps to L0. The rest of the page is then not drawn, and the
-        ' error is reported.
+        'PAGINA
         On Error GoTo L0
+        'Intestazione
+        Dim CMDT As String = "SELECT ID FROM FattureR WHERE (Numero=@Numero AND Anno=@Anno AND Numerazione ='')"
+        ' The invoice is found by number and year among rows with an empty Numerazione, and only
+        ' the first match is read. If there is no match, rsp(0) raises an error and the page stops
+        ' at L0.
+        Dim cmp As New MySqlCommand(CMDT, objConnection)
+        cmp.Parameters.AddWithValue("@Numero", ComboBox7.Text)
+        cmp.Parameters.AddWithValue("@Anno", ComboBox1.Text)
+        Dim rsp As MySqlDataReader = cmp.ExecuteReader
+        rsp.Read()
+        Dim FatID As Integer = rsp(0)
+        rsp.Close()
 
-        ' Only the first matching row is read. If no invoice matches Numero, Anno and an empty
-        ' Numerazione, Item(0) raises an error and the handler goes to L0.
-        Dim SQL As String = "SELECT ID FROM FattureR WHERE (Numero=@Numero AND Anno=@Anno AND Numerazione ='')"
-        Dim CMD1 As New MySqlCommand(SQL, objConnection)
-        CMD1.Parameters.AddWithValue("@Numero", ComboBox7.Text)
-        CMD1.Parameters.AddWithValue("@Anno", ComboBox1.Text)
-        Dim RS1 As MySqlDataReader = CMD1.ExecuteReader
-        RS1.Read()
-        IDFattura = RS1.Item(0)
-        RS1.Close()
-        ' IDFattura is an Integer, so only digits are concatenated into the query.
-        SQL = "Select * FROM IntestazioneFatturaR Where Fattura=" & IDFattura
-        CMD2 = New MySqlCommand(SQL, objConnection)
-        RS2 = CMD2.ExecuteReader()
-        RS2.Read()
-        ' INDIRIZZO E PARTITA IVA   ************************
-        Dim Testo As String = RS2.Item(1).ToString
-        e.Graphics.DrawString(Testo, NS, Brushes.Black, 450, 40)
+        CMDT = "Select * FROM IntestazioneFatturaR Where Fattura=" & FatID
 
-        Testo = "Via " & RS2.Item(2).ToString & " N° " & RS2.Item(3).ToString
-        e.Graphics.DrawString(Testo, NS, Brushes.Black, 450, 60)
-
-        Testo = "CAP " & RS2.Item(4).ToString & " - " & RS2.Item(5).ToString & " - " & RS2.Item(6).ToString
-        e.Graphics.DrawString(Testo, NS, Brushes.Black, 450, 80)
-
-        Testo = RS2.Item(7).ToString
-        e.Graphics.DrawString(Testo, NT, Brushes.Black, 505, 175)
-
-        Testo = RS2.Item(8).ToString
-        e.Graphics.DrawString(Testo, NF, Brushes.Black, 640, 175)
-        ' The health registration line is printed only when column 9 is not empty.
-        If RS2.Item(9).ToString <> "" Then
-            Testo = "Reg. Sanità N° " & RS2.Item(9).ToString
-            e.Graphics.DrawString(Testo, NS, Brushes.Black, 450, 100)
+        Dim comm As New MySqlCommand(CMDT, objConnection)
+        Dim reader As MySqlDataReader = comm.ExecuteReader
+        Dim FT As String
+        reader.Read()
+        ' The header columns are read by position: 1 is the name, 2-3 the street and number, 4-6
+        ' the CAP line, 7 and 8 the texts at y 175, and 9 an optional registration number.
+        ' Reordering the table's columns moves the text to the wrong place.
+        FT = reader(1).ToString
+        e.Graphics.DrawString(FT, FONT11B, Brushes.Black, 450, 40)
+        FT = "Via " & reader(2).ToString & " N° " & reader(3).ToString
+        e.Graphics.DrawString(FT, FONT11B, Brushes.Black, 450, 60)
+        FT = "CAP " & reader(4).ToString & " - " & reader(5).ToString & " - " & reader(6).ToString
+        e.Graphics.DrawString(FT, FONT11B, Brushes.Black, 450, 80)
+        FT = reader(7).ToString
+        e.Graphics.DrawString(FT, FONT10, Brushes.Black, 505, 175)
+        FT = reader(8).ToString
+        e.Graphics.DrawString(FT, FONT8, Brushes.Black, 640, 175)
+        ' The registration line is drawn only when column 9 is not empty.
+        If reader(9).ToString <> "" Then
+            FT = "Reg. Sanità N° " & reader(9).ToString
+            e.Graphics.DrawString(FT, FONT11B, Brushes.Black, 450, 100)
         End If
-        RS2.Close()
-        ' INTESTAZIONE MITTENTE   **************************
-        ' RAGIONE SOCIALE   *********************************
-        Testo = TextBox20.Text & " " & TextBox19.Text & " " & TextBox21.Text
-        e.Graphics.DrawString(Testo, NT, Brushes.Black, 40, 20)
-        ' INDIRIZZO E PARTITA IVA   *************************
-        Testo = TextBox4.Text & "   N° " & TextBox5.Text
-        e.Graphics.DrawString(Testo, NT, Brushes.Black, 40, 45)
+        reader.Close()
+        'Emittente
+        FT = TextBox20.Text & " " & TextBox19.Text & " " & TextBox21.Text
+        e.Graphics.DrawString(FT, FONT10, Brushes.Black, 40, 20)
 
-        Testo = TextBox7.Text & " - " & TextBox3.Text & " (" & TextBox22.Text & ")"
-        e.Graphics.DrawString(Testo, NT, Brushes.Black, 40, 70)
-
-
-        Testo = "Piva " & TextBox8.Text & " - CF " & TextBox9.Text
-        e.Graphics.DrawString(Testo, NT, Brushes.Black, 40, 95)
-
-        Dim Dat As Date
-        ' The string is converted to a Date using the current culture's day/month/year order.
-        ' Text that cannot be converted sends the handler to L0.
-        Dat = GIORNO & "/" & ComboBox9.Text & "/" & ComboBox1.Text
-
-        ' TIPO DOCUMENTO    ********************************************************
-        Testo = "Fattura"
-        e.Graphics.DrawString(Testo, NT, Brushes.Black, 40, 175)
-        ' NUMERO DOCUMENTO  ********************************************************
-        If ComboBox10.Text <> " " Then
-            Testo = TextBox24.Text & "/" & ComboBox10.Text
+        FT = TextBox4.Text & "   N° " & TextBox5.Text
+        e.Graphics.DrawString(FT, FONT10, Brushes.Black, 40, 45)
+        FT = TextBox7.Text & " - " & TextBox3.Text & " (" & TextBox22.Text & ")"
+        e.Graphics.DrawString(FT, FONT10, Brushes.Black, 40, 70)
+        FT = "Piva " & TextBox8.Text & " - CF " & TextBox9.Text
+        e.Graphics.DrawString(FT, FONT10, Brushes.Black, 40, 95)
+        'Intestazione Fatture
+        Dim DATATD As Date = GIORNO & "/" & ComboBox9.Text & "/" & ComboBox1.Text
+        FT = "Fattura"
+        e.Graphics.DrawString(FT, FONT10, Brushes.Black, 40, 175)
+        If ComboBox10.Text = " " Then
+            FT = TextBox24.Text
         Else
-            Testo = TextBox24.Text
+            FT = TextBox24.Text & "/" & ComboBox10.Text
         End If
-        ' This is rough right alignment: the text moves left 5 px per character. For example,
-        ' a two-character number starts at x = 200.
-        e.Graphics.DrawString(Testo, NT, Brushes.Black, 210 - TextBox24.Text.Length * 5, 175)
-
-        Testo = Dat
-        e.Graphics.DrawString(Testo, NT, Brushes.Black, 280, 175)
-        Testo = NumPagParziale & "/" & NumPagine
-        e.Graphics.DrawString(Testo, NT, Brushes.Black, 375, 175)
-
-        Testo = ComboBox4.Text
-        e.Graphics.DrawString(Testo, NT, Brushes.Black, 40, 240)
-
-
-
+        ' Each character moves the number 5 to the left so that it ends near x 210. For example,
+        ' "123" starts at 195.
+        e.Graphics.DrawString(FT, FONT10, Brushes.Black, 210 - (TextBox24.Text.Length * 5), 175)
+        'Data
+        FT = DATATD
+        e.Graphics.DrawString(FT, FONT10, Brushes.Black, 280, 175)
+        'Pagina
+        FT = NumPagParziale & "/" & NumPagine
+        e.Graphics.DrawString(FT, FONT10, Brushes.Black, 375, 175)
+        'Pagamento
+        FT = ComboBox4.Text
+        e.Graphics.DrawString(FT, FONT10, Brushes.Black, 40, 240)
         If TextBox23.Text <> "" Then
-            Testo = "N° sc: " & TextBox23.Text
-            e.Graphics.DrawString(Testo, NT, Brushes.Black, 40, 205)
+            FT = "N° sc: " & TextBox23.Text
+            e.Graphics.DrawString(FT, FONT10, Brushes.Black, 40, 205)
         End If
-
-        ' The exemption note appears only while ComboBox6 is visible on the form.
+        ' The exemption line is drawn on every page whenever ComboBox6 is visible, not only on the
+        ' last one.
         If ComboBox6.Visible = True Then
-            Testo = "Iva Esente per " & ComboBox6.Text & " : " & TextBox13.Text
-            e.Graphics.DrawString(Testo, NT, Brushes.Black, 40, 963)
+            FT = "Iva Esente per " & ComboBox6.Text & " : " & TextBox13.Text
+            e.Graphics.DrawString(FT, FONT10, Brushes.Black, 40, 963)
         End If
-
-        ' Each page covers the line slots STARTC to ENDC - 1. A middle page advances by
-        ' RigheAssegnatePerPagina. The last page runs to NumeroRighe.
+        ' Paging rule: a page that is not the last takes the next 20 rows after ENDC, and the last
+        ' page takes everything from ENDC up to NumeroRighe. With 45 rows and 3 pages, the pages
+        ' show rows 0-19, 20-39 and 40-44.
         If NumPagParziale >= NumPagine Then
             STARTC = ENDC
             ENDC = NumeroRighe
         Else
             STARTC = ENDC
-            ENDC = ENDC + RigheAssegnatePerPagina
+            ENDC = ENDC + 20
         End If
-
-        For I = STARTC To ENDC - 1
-            ' Once RIGHEfatte reaches NumeroRighe, the remaining slots of the window are
-            ' skipped and nothing more is drawn.
+        For i As Integer = STARTC To ENDC - 1
+            ' This guard stops drawing once RIGHEfatte reaches NumeroRighe, and RIGHEfatte records
+            ' how many rows have been printed so far.
             If RIGHEfatte - 1 < NumeroRighe - 1 Then
-                e.Graphics.DrawString(Me.DataGridView1.Rows(RigaI).Cells(2).Value, NT, Brushes.Black, 40, 280 + I * 25 - (NumPagParziale - 1) * RigheAssegnatePerPagina * 25)
-                If Me.DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length < 35 Then
-                    e.Graphics.DrawString(Me.DataGridView1.Rows(RigaI).Cells(3).Value, NT, Brushes.Black, 148, 280 + I * 25 - (NumPagParziale - 1) * RigheAssegnatePerPagina * 25)
-                    ' Exactly one comma means the value already has decimals. In that case it
-                    ' is printed as is and shifted right 20 px. Otherwise ",00" is appended.
-                    ' For example, "12" prints as "12,00" at x = 580 - 10 = 570.
-                    If UBound(Split(Me.DataGridView1.Rows(RigaI).Cells(4).Value.ToString, ",")) = 1 Then
-                        X = 20
-                        Y = ""
-                    Else
-                        X = 0
-                        Y = ",00"
-                    End If
-                    e.Graphics.DrawString(Me.DataGridView1.Rows(RigaI).Cells(4).Value & Y, NT, Brushes.Black, 580 - Int(Me.DataGridView1.Rows(RigaI).Cells(4).Value.ToString.Length) * 5 + X, 280 + I * 25 - (NumPagParziale - 1) * RigheAssegnatePerPagina * 25)
-                    If UBound(Split(Me.DataGridView1.Rows(RigaI).Cells(5).Value.ToString, ",")) = 1 Then
-                        X = 20
-                        Y = ""
-                    Else
-                        X = 0
-                        Y = ",00"
-                    End If
-                    e.Graphics.DrawString(Me.DataGridView1.Rows(RigaI).Cells(5).Value & Y, NT, Brushes.Black, 700 - Int(Me.DataGridView1.Rows(RigaI).Cells(5).Value.ToString.Length) * 5 + X, 280 + I * 25 - (NumPagParziale - 1) * RigheAssegnatePerPagina * 25)
-                    RIGHEfatte += 1
+                ' The y position restarts at 280 on each page by subtracting 500 (20 rows × 25)
+                ' per earlier page. For example, row 23 on page 2 is drawn at 280 + 575 - 500 =
+                ' 355, which is the second slot.
+                e.Graphics.DrawString(DataGridView1.Rows(i).Cells(0).Value & " " & DataGridView1.Rows(i).Cells(1).Value, FONT10, Brushes.Black, 460 - Int(DataGridView1.Rows(i).Cells(1).Value.ToString.Length) * 5, 280 + ((i) * 25) - ((NumPagParziale - 1) * 20 * 25))
+                e.Graphics.DrawString(DataGridView1.Rows(i).Cells(2).Value, FONT10, Brushes.Black, 40, 280 + ((i) * 25) - ((NumPagParziale - 1) * 20 * 25))
+                e.Graphics.DrawString(DataGridView1.Rows(i).Cells(3).Value, FONT10, Brushes.Black, 148, 280 + ((i) * 25) - ((NumPagParziale - 1) * 20 * 25))
+
+                ' An amount that contains one comma is printed as it is, moved 20 to the right. An
+                ' amount without a comma gets ",00", so 15 prints as "15,00".
+                Dim parti() As String = Split(DataGridView1.Rows(i).Cells(4).Value.ToString, ",")
+                If UBound(parti) = 1 Then
+                    x = 20
+                    y = ""
                 Else
-                    ' A long description is cut into chunks of 35 characters. For example, a
-                    ' 50-character text gives Int(50 / 35) + 1 = 2 chunks: 35 characters, then
-                    ' the remaining 15.
-                    Dim Frazioni As Integer = (Me.DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length - 1) \ 35 + 1
-                    Dim Caratteri As Integer = 0
-                    Dim Fx As Integer
-                    For Fx = 0 To Frazioni - 1
-                        ' Only a chunk with more text after it takes a full 35 characters. The
-                        ' last chunk takes whatever remains.
-                        If Me.DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length > (Fx + 1) * 35 Then
-                            Caratteri = 35
-                            e.Graphics.DrawString(Me.DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Substring(35 * Fx, Caratteri), NT, Brushes.Black, 148, 280 + I * 25 - (NumPagParziale - 1) * RigheAssegnatePerPagina * 25)
-                            ' Changing the For variable inside the loop is legal in VB. Each
-                            ' full chunk pushes later output down one line, so the amounts and
-                            ' codes of this row print beside the last chunk of the
-                            ' description.
-                            I += 1
-                        Else
-                            Caratteri = Me.DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length - Fx * 35
-                            e.Graphics.DrawString(Me.DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Substring(35 * Fx, Caratteri), NT, Brushes.Black, 148, 280 + I * 25 - (NumPagParziale - 1) * RigheAssegnatePerPagina * 25)
-                        End If
-                    Next
-                    ' Each chunk counts as one printed line, so RIGHEfatte stays in step with
-                    ' the line total used for paging.
-                    RIGHEfatte += Frazioni
-
-                    If UBound(Split(Me.DataGridView1.Rows(RigaI).Cells(4).Value.ToString, ",")) = 1 Then
-                        X = 20
-                        Y = ""
-                    Else
-                        X = 0
-                        Y = ",00"
-                    End If
-                    e.Graphics.DrawString(Me.DataGridView1.Rows(RigaI).Cells(4).Value & Y, NT, Brushes.Black, 580 - Int(Me.DataGridView1.Rows(RigaI).Cells(4).Value.ToString.Length) * 5 + X, 280 + I * 25 - (NumPagParziale - 1) * RigheAssegnatePerPagina * 25)
-                    If UBound(Split(Me.DataGridView1.Rows(RigaI).Cells(5).Value.ToString, ",")) = 1 Then
-                        X = 20
-                        Y = ""
-                    Else
-                        X = 0
-                        Y = ",00"
-                    End If
-                    e.Graphics.DrawString(Me.DataGridView1.Rows(RigaI).Cells(5).Value & Y, NT, Brushes.Black, 700 - Int(Me.DataGridView1.Rows(RigaI).Cells(5).Value.ToString.Length) * 5 + X, 280 + I * 25 - (NumPagParziale - 1) * RigheAssegnatePerPagina * 25)
-
+                    x = 0
+                    y = ",00"
                 End If
-                ' The codes in cells 0 and 1 go on slot I. For a wrapped description, that is
-                ' its last line.
-                e.Graphics.DrawString(Me.DataGridView1.Rows(RigaI).Cells(0).Value & " " & Me.DataGridView1.Rows(RigaI).Cells(1).Value, NT, Brushes.Black, 460 - Int(Me.DataGridView1.Rows(RigaI).Cells(1).Value.ToString.Length) * 5, 280 + I * 25 - (NumPagParziale - 1) * RigheAssegnatePerPagina * 25)
+                e.Graphics.DrawString(DataGridView1.Rows(i).Cells(4).Value & y, FONT10, Brushes.Black, 580 - Int(DataGridView1.Rows(i).Cells(4).Value.ToString.Length) * 5 + x, 280 + ((i) * 25) - ((NumPagParziale - 1) * 20 * 25))
+
+                Dim z() As String = Split(DataGridView1.Rows(i).Cells(5).Value.ToString, ",")
+                If UBound(z) = 1 Then
+                    x = 20
+                    y = ""
+                Else
+                    x = 0
+                    y = ",00"
+                End If
+                e.Graphics.DrawString(DataGridView1.Rows(i).Cells(5).Value & y, FONT10, Brushes.Black, 700 - Int(DataGridView1.Rows(i).Cells(5).Value.ToString.Length) * 5 + x, 280 + ((i) * 25) - ((NumPagParziale - 1) * 20 * 25))
+                RIGHEfatte = i + 1
+
             End If
-            ' RigaI moves to the next grid row on every slot, whether or not anything was
-            ' drawn.
-            RigaI += 1
         Next
-
-        ' CALCOLO TOTALI    *********************************************
+        'Totali
         If NumPagParziale >= NumPagine Then
+            Dim IMPONE1 As Double = 0
+            Dim IMPONE2 As Double = 0
+            Dim IMPONE3 As Double = 0
+            Dim IMPONE4 As Double = 0
+            Dim IVALORE1 As Double = 0
+            Dim IVALORE2 As Double = 0
+            Dim IVALORE3 As Double = 0
+            Dim IVALORE4 As Double = 0
+            Dim TOTALE As Double = 0
+            Dim DEPOSITO As Double = 0
+            Dim DP As Double = 0
+            Dim iimp1 As Double = 0
+            Dim iimp2 As Double = 0
+            Dim iimp3 As Double = 0
+            Dim iimp4 As Double = 0
+            Dim ITOTALE As Double = 0
+            Dim TOTALEDOVUTO As Double = 0
+            Dim TOTFORMATTATO As String = ""
+            Dim TOTRITFORMATTATO As String = ""
+            'Calcolo Iva e Netto
 
-            Dim FP1, FP2, FP3, FP4 As Double
-            Dim RIGHEFATTURATE As Double
-            Dim RIGHEFATTURATE1, RIGHEFATTURATE2, RIGHEFATTURATE3, RIGHEFATTURATE4 As Double
-            FP1 = 0
-            FP2 = 0
-            FP3 = 0
-            FP4 = 0
-            Dim Castelletto1, Castelletto2, Castelletto3, Castelletto4 As Double
-            Castelletto1 = 0
-            Castelletto2 = 0
-            Castelletto3 = 0
-            Castelletto4 = 0
-            Dim Fnetto, FTotfatt, St3 As String
-            RIGHEFATTURATE = 0
-            RIGHEFATTURATE1 = 0
-            RIGHEFATTURATE2 = 0
-            RIGHEFATTURATE3 = 0
-            RIGHEFATTURATE4 = 0
-            Fnetto = ""
-            FTotfatt = ""
-            Dim R As Integer
-            For R = 0 To DataGridView1.RowCount - 1 'son costretto ad avere la riga vuota
-                ' Cell 6 holds the VAT rate and is matched against FIVA1 to FIVA4. A row whose
-                ' rate matches none of them is added to no per-rate taxable total.
-                Select Case Me.DataGridView1.Rows(R).Cells(6).Value.ToString
+            For i As Integer = 0 To DataGridView1.RowCount - 1
+                ' Rows are grouped by comparing the text of column 6 with FIVA1..FIVA4. A row
+                ' whose rate matches none of them adds to no rate sum.
+                Select Case DataGridView1.Rows(i).Cells(6).Value.ToString
                     Case FIVA1
-                        FP1 += Me.DataGridView1.Rows(R).Cells(5).Value
-                        RIGHEFATTURATE1 += Me.DataGridView1.Rows(R).Cells(7).Value
+                        IMPONE1 = IMPONE1 + DataGridView1.Rows(i).Cells(5).Value
+                        iimp1 = iimp1 + DataGridView1.Rows(i).Cells(7).Value
                     Case FIVA2
-                        FP2 += Me.DataGridView1.Rows(R).Cells(5).Value
-                        RIGHEFATTURATE2 += Me.DataGridView1.Rows(R).Cells(7).Value
+                        IMPONE2 = IMPONE2 + DataGridView1.Rows(i).Cells(5).Value
+                        iimp2 = iimp2 + DataGridView1.Rows(i).Cells(7).Value
                     Case FIVA3
-                        FP3 += Me.DataGridView1.Rows(R).Cells(5).Value
-                        RIGHEFATTURATE3 += Me.DataGridView1.Rows(R).Cells(7).Value
+                        IMPONE3 = IMPONE3 + DataGridView1.Rows(i).Cells(5).Value
+                        iimp3 = iimp3 + DataGridView1.Rows(i).Cells(7).Value
                     Case FIVA4
-                        FP4 += Me.DataGridView1.Rows(R).Cells(5).Value
-                        RIGHEFATTURATE4 += Me.DataGridView1.Rows(R).Cells(7).Value
+                        IMPONE4 = IMPONE4 + DataGridView1.Rows(i).Cells(5).Value
+                        iimp4 = iimp4 + DataGridView1.Rows(i).Cells(7).Value
 
                 End Select
-                ' Questa variabile varrà a determinare l'esclusione dell'imponibile e delle Iva
-                'sul saldo della fattura nel caso di pagamento totale
-                RIGHEFATTURATE += Me.DataGridView1.Rows(R).Cells(7).Value
-                ' The VAT summary is drawn only once, on the last grid row, after every
-                ' per-rate sum is complete.
-                If R = DataGridView1.RowCount - 1 Then
-                    ' St3 keeps the integer part, the comma and one decimal. It is used only
-                    ' to estimate text width for alignment. For example, 123,45 gives "123,4".
-                    ' The comma is the decimal separator produced by the current culture.
-                    St3 = FP1.ToString.Substring(0, FP1.ToString.IndexOf(",") + 2)
-                    If UBound(Split(FP1, ",")) = 1 Then
-                        If St3.LastIndexOf(",") = St3.Length - 2 Then
+                ITOTALE = ITOTALE + DataGridView1.Rows(i).Cells(7).Value
+                ' The rate block is drawn once, when the loop reaches row ENDC - 1. On the last
+                ' page that row is NumeroRighe - 1, so the four rate sums are complete by then.
+                If i = ENDC - 1 Then
+
+                    ' The padding here depends on the comma as the decimal separator in ToString.
+                    ' With no comma, ",00" is appended. With a comma, the text kept through one
+                    ' decimal digit decides whether "0" or "00" is added and how far X shifts the
+                    ' position.
+                    TOTFORMATTATO = IMPONE1.ToString.Substring(0, IMPONE1.ToString.IndexOf(",") + 2)
+                    Dim xa() As String = Split(IMPONE1, ",")
+                    If UBound(xa) = 1 Then
+                        If TOTFORMATTATO.LastIndexOf(",") = TOTFORMATTATO.Length - 2 Then
                             X = 10
-                            If CStr(FP1).LastIndexOf(",") = CStr(FP1).Length - 2 Then Y = "0" Else Y = ""
-                        ElseIf St3.LastIndexOf(",") = St3.Length - 1 Then
+                            If CStr(IMPONE1).LastIndexOf(",") = CStr(IMPONE1).Length - 2 Then y = "0" Else y = ""
+                        ElseIf TOTFORMATTATO.LastIndexOf(",") = TOTFORMATTATO.Length - 1 Then
                             X = 20
-                            Y = "00"
+                            y = "00"
                         Else
-                            Y = ""
+                            y = ""
                         End If
                     Else
                         X = 0
-                        Y = ",00"
+                        y = ",00"
                     End If
-
-                    e.Graphics.DrawString(FIVA1 & "% " & ComboBox6.Text, NT, Brushes.Black, 54, 873)
-                    e.Graphics.DrawString(FP1 & Y, NT, Brushes.Black, 210 - Int(St3.ToString.Length) * 5 + X, 873)
+                    ' The first rate row also prints the ComboBox6 text beside the percentage.
+                    e.Graphics.DrawString(FIVA1 & "% " & ComboBox6.Text, FONT10, Brushes.Black, 54, 873)
+                    e.Graphics.DrawString(IMPONE1 & y, FONT10, Brushes.Black, 210 - (Int(TOTFORMATTATO.ToString.Length) * 5) + X, 873)
                     X = 0
-                    ' The first rate's tax is always printed as zero. The text "0,00" converts
-                    ' to the Double 0.
-                    Castelletto1 = "0,00"
-                    e.Graphics.DrawString(Castelletto1 & ",00", NT, Brushes.Black, 300 - Int(Castelletto1.ToString.Length) * 5 + X, 873)
+                    ' IVALORE1 is always zero here, so the first rate adds nothing to the VAT
+                    ' total iimp5.
+                    IVALORE1 = "0,00"
+                    e.Graphics.DrawString(IVALORE1 & ",00", FONT10, Brushes.Black, 300 - (Int(IVALORE1.ToString.Length) * 5) + X, 873)
 
-                    St3 = FP2.ToString.Substring(0, FP2.ToString.IndexOf(",") + 2)
-                    If UBound(Split(FP2, ",")) = 1 Then
-                        If St3.LastIndexOf(",") = St3.Length - 2 Then
+                    Dim TOTFORMATTATO2 As String = IMPONE2.ToString.Substring(0, IMPONE2.ToString.IndexOf(",") + 2)
+
+
+                    Dim ya() As String = Split(IMPONE2, ",")
+                    If UBound(ya) = 1 Then
+                        If TOTFORMATTATO2.LastIndexOf(",") = TOTFORMATTATO2.Length - 2 Then
                             X = 10
-                            If CStr(FP2).LastIndexOf(",") = CStr(FP2).Length - 2 Then Y = "0" Else Y = ""
-                        ElseIf St3.LastIndexOf(",") = St3.Length - 1 Then
+                            If CStr(IMPONE2).LastIndexOf(",") = CStr(IMPONE2).Length - 2 Then y = "0" Else y = ""
+                        ElseIf TOTFORMATTATO2.LastIndexOf(",") = TOTFORMATTATO2.Length - 1 Then
                             X = 20
-                            Y = "00"
+                            y = "00"
                         Else
-                            Y = ""
+                            y = ""
                         End If
                     Else
                         X = 0
-                        Y = ",00"
-                    End If
+                        y = ",00"
 
-                    e.Graphics.DrawString(FIVA2 & "%", NT, Brushes.Black, 97, 895)
-                    e.Graphics.DrawString(FP2 & Y, NT, Brushes.Black, 210 - Int(St3.ToString.Length) * 5 + X, 895)
-                    ' calcola I.V.A.
-                    Castelletto2 = (FP2 - RIGHEFATTURATE2) / 100 * FIVA2
-                    ' Rounding is to cents, with halves away from zero. For example, 10,125
-                    ' becomes 10,13.
-                    Castelletto2 = Math.Round(Castelletto2, 2, MidpointRounding.AwayFromZero)
-                    Dim St4 As String = Castelletto2.ToString.Substring(0, Castelletto2.ToString.IndexOf(",") + 2)
-                    If UBound(Split(Castelletto2, ",")) = 1 Then
-                        If St4.LastIndexOf(",") = St4.Length - 2 Then
+                    End If
+                    e.Graphics.DrawString(FIVA2 & "%", FONT10, Brushes.Black, 97, 895)
+                    e.Graphics.DrawString(IMPONE2 & y, FONT10, Brushes.Black, 210 - (Int(TOTFORMATTATO2.ToString.Length) * 5) + X, 895)
+                    'iva2
+                    IVALORE2 = ((IMPONE2 - iimp2) / 100) * FIVA2
+                    ' AwayFromZero sends midpoints up, so 2,125 becomes 2,13 instead of the
+                    ' banker's 2,12.
+                    IVALORE2 = Math.Round(IVALORE2, 2, MidpointRounding.AwayFromZero)
+                    Dim TOTFORMATTATO3 As String = IVALORE2.ToString.Substring(0, IVALORE2.ToString.IndexOf(",") + 2)
+                    Dim totpar2 As String = ""
+                    Dim za() As String = Split(IVALORE2, ",")
+
+                    If UBound(za) = 1 Then
+                        If TOTFORMATTATO3.LastIndexOf(",") = TOTFORMATTATO3.Length - 2 Then
                             X = 10
-                            If CStr(Castelletto2).LastIndexOf(",") = CStr(Castelletto2).Length - 2 Then Y = "0" Else Y = ""
-                        ElseIf St4.LastIndexOf(",") = St4.Length - 1 Then
+                            If CStr(IVALORE2).LastIndexOf(",") = CStr(IVALORE2).Length - 2 Then y = "0" Else y = ""
+                        ElseIf TOTFORMATTATO3.LastIndexOf(",") = TOTFORMATTATO3.Length - 1 Then
                             X = 20
-                            Y = "00"
+                            y = "00"
                         Else
-                            Y = ""
+                            y = ""
                         End If
+
                     Else
                         X = 0
-                        Y = ",00"
+                        y = ",00"
                     End If
-                    e.Graphics.DrawString(Castelletto2 & Y, NT, Brushes.Black, 300 - Int(St4.ToString.Length) * 5 + X, 895)
+                    e.Graphics.DrawString(IVALORE2 & y, FONT10, Brushes.Black, 300 - (Int(TOTFORMATTATO3.ToString.Length) * 5) + X, 895)
 
-                    St3 = FP3.ToString.Substring(0, FP3.ToString.IndexOf(",") + 2)
-                    If UBound(Split(FP3, ",")) = 1 Then
-                        If St3.LastIndexOf(",") = St3.Length - 2 Then
+                    Dim TOTFORMATTATO4 As String = IMPONE3.ToString.Substring(0, IMPONE3.ToString.IndexOf(",") + 2)
+                    Dim TOTFORMATTATO5 As String = ""
+
+                    Dim wa() As String = Split(IMPONE3, ",")
+                    If UBound(wa) = 1 Then
+                        If TOTFORMATTATO4.LastIndexOf(",") = TOTFORMATTATO4.Length - 2 Then
                             X = 10
-                            If CStr(FP3).LastIndexOf(",") = CStr(FP3).Length - 2 Then Y = "0" Else Y = ""
-                        ElseIf St3.LastIndexOf(",") = St3.Length - 1 Then
+                            If CStr(IMPONE3).LastIndexOf(",") = CStr(IMPONE3).Length - 2 Then y = "0" Else y = ""
+                        ElseIf TOTFORMATTATO4.LastIndexOf(",") = TOTFORMATTATO4.Length - 1 Then
                             X = 20
-                            Y = "00"
+                            y = "00"
                         Else
-                            Y = ""
+                            y = ""
                         End If
+
+
                     Else
                         X = 0
-                        Y = ",00"
+                        y = ",00"
                     End If
-
-                    e.Graphics.DrawString(FIVA3 & "%", NT, Brushes.Black, 90, 917)
-                    e.Graphics.DrawString(FP3 & Y, NT, Brushes.Black, 210 - Int(St3.ToString.Length) * 5 + X, 917)
-                    ' calcola I.V.A.
-                    Castelletto3 = (FP3 - (RIGHEFATTURATE3)) / 100 * FIVA3
-                    Castelletto3 = Math.Round(Castelletto3, 2, MidpointRounding.AwayFromZero)
-                    Dim St5 As String = Castelletto3.ToString.Substring(0, Castelletto3.ToString.IndexOf(",") + 2)
-                    If UBound(Split(Castelletto3, ",")) = 1 Then
-                        If St5.LastIndexOf(",") = St5.Length - 2 Then
+                    e.Graphics.DrawString(FIVA3 & "%", FONT10, Brushes.Black, 90, 917)
+                    e.Graphics.DrawString(IMPONE3 & y, FONT10, Brushes.Black, 210 - (Int(TOTFORMATTATO4.ToString.Length) * 5) + X, 917)
+                    'iva3
+                    IVALORE3 = ((IMPONE3 - iimp3) / 100) * FIVA3
+                    IVALORE3 = Math.Round(IVALORE3, 2, MidpointRounding.AwayFromZero)
+                    TOTRITFORMATTATO = IVALORE3.ToString.Substring(0, IVALORE3.ToString.IndexOf(",") + 2)
+                    Dim totpar4 As String = ""
+                    Dim va() As String = Split(IVALORE3, ",")
+                    If UBound(va) = 1 Then
+                        If TOTRITFORMATTATO.LastIndexOf(",") = TOTRITFORMATTATO.Length - 2 Then
                             X = 10
-                            If CStr(Castelletto3).LastIndexOf(",") = CStr(Castelletto3).Length - 2 Then Y = "0" Else Y = ""
-                        ElseIf St5.LastIndexOf(",") = St5.Length - 1 Then
+                            If CStr(IVALORE3).LastIndexOf(",") = CStr(IVALORE3).Length - 2 Then y = "0" Else y = ""
+                        ElseIf TOTRITFORMATTATO.LastIndexOf(",") = TOTRITFORMATTATO.Length - 1 Then
                             X = 20
-                            Y = "00"
+                            y = "00"
                         Else
-                            Y = ""
+                            y = ""
                         End If
+
                     Else
                         X = 0
-                        Y = ",00"
+                        y = ",00"
                     End If
-                    e.Graphics.DrawString(Castelletto3 & Y, NT, Brushes.Black, 300 - Int(St5.ToString.Length) * 5 + X, 917)
+                    e.Graphics.DrawString(IVALORE3 & y, FONT10, Brushes.Black, 300 - (Int(TOTRITFORMATTATO.ToString.Length) * 5) + X, 917)
 
-                    St3 = FP4.ToString.Substring(0, FP4.ToString.IndexOf(",") + 2)
-                    If UBound(Split(St3, ",")) = 1 Then
-                        If St3.LastIndexOf(",") = St3.Length - 2 Then
+                    Dim TOTFORMATTATO6 As String = IMPONE4.ToString.Substring(0, IMPONE4.ToString.IndexOf(",") + 2)
+                    Dim TOTFORMATTATO7 As String = ""
+                    Dim vb() As String = Split(TOTFORMATTATO6, ",")
+                    If UBound(vb) = 1 Then
+                        If TOTFORMATTATO6.LastIndexOf(",") = TOTFORMATTATO6.Length - 2 Then
                             X = 10
-                            If CStr(FP4).LastIndexOf(",") = CStr(FP4).Length - 2 Then Y = "0" Else Y = ""
-                        ElseIf St3.LastIndexOf(",") = St3.Length - 1 Then
+                            If CStr(IMPONE4).LastIndexOf(",") = CStr(IMPONE4).Length - 2 Then y = "0" Else y = ""
+                        ElseIf TOTFORMATTATO6.LastIndexOf(",") = TOTFORMATTATO6.Length - 1 Then
                             X = 20
-                            Y = "00"
+                            y = "00"
                         Else
-                            Y = ""
+                            y = ""
                         End If
+
                     Else
                         X = 0
-                        Y = ",00"
+                        y = ",00"
                     End If
-
-                    e.Graphics.DrawString(FIVA4 & "%", NT, Brushes.Black, 90, 939)
-                    e.Graphics.DrawString(FP4 & Y, NT, Brushes.Black, 210 - Int(St3.ToString.Length) * 5 + X, 939)
-                    ' calcola I.V.A.
-                    Castelletto4 = (FP4 - (RIGHEFATTURATE4)) / 100 * FIVA4
-                    Castelletto4 = Math.Round(Castelletto4, 2, MidpointRounding.AwayFromZero)
-                    Dim St6 As String = Castelletto4.ToString.Substring(0, Castelletto4.ToString.IndexOf(",") + 2)
-                    If UBound(Split(Castelletto4, ",")) = 1 Then
-                        If St6.LastIndexOf(",") = St6.Length - 2 Then
+                    e.Graphics.DrawString(FIVA4 & "%", FONT10, Brushes.Black, 90, 939)
+                    e.Graphics.DrawString(IMPONE4 & y, FONT10, Brushes.Black, 210 - (Int(TOTFORMATTATO6.ToString.Length) * 5) + X, 939)
+                    'iva4
+                    IVALORE4 = ((IMPONE4 - iimp4) / 100) * FIVA4
+                    IVALORE4 = Math.Round(IVALORE4, 2, MidpointRounding.AwayFromZero)
+                    Dim TOTFORMATTATO8 As String = IVALORE4.ToString.Substring(0, IVALORE4.ToString.IndexOf(",") + 2)
+                    Dim TOTFORMATTATO9 As String = ""
+                    Dim vc() As String = Split(IVALORE4, ",")
+                    If UBound(vc) = 1 Then
+                        If TOTFORMATTATO8.LastIndexOf(",") = TOTFORMATTATO8.Length - 2 Then
                             X = 10
-                            If CStr(Castelletto4).LastIndexOf(",") = CStr(Castelletto4).Length - 2 Then Y = "0" Else Y = ""
-                        ElseIf St6.LastIndexOf(",") = St6.Length - 1 Then
+                            If CStr(IVALORE4).LastIndexOf(",") = CStr(IVALORE4).Length - 2 Then y = "0" Else y = ""
+                        ElseIf TOTFORMATTATO8.LastIndexOf(",") = TOTFORMATTATO8.Length - 1 Then
                             X = 20
-                            Y = "00"
+                            y = "00"
                         Else
-                            Y = ""
+                            y = ""
                         End If
+
                     Else
                         X = 0
-                        Y = ",00"
+                        y = ",00"
                     End If
-                    e.Graphics.DrawString(Castelletto4 & Y, NT, Brushes.Black, 300 - Int(St6.ToString.Length) * 5 + X, 939)
+                    e.Graphics.DrawString(IVALORE4 & y, FONT10, Brushes.Black, 300 - (Int(TOTFORMATTATO8.ToString.Length) * 5) + X, 939)
                 End If
-
             Next
-            ' Totali
-
-            RIGHEFATTURATE = RIGHEFATTURATE1 + RIGHEFATTURATE2 + RIGHEFATTURATE3 + RIGHEFATTURATE4
-            Dim St2 As String
-            St2 = RIGHEFATTURATE.ToString.Substring(0, RIGHEFATTURATE.ToString.IndexOf(",") + 2)
-            If UBound(Split(RIGHEFATTURATE, ",")) = 1 Then
-                If St2.LastIndexOf(",") = St2.Length - 2 Then
+            'IMPONIBILE TOTALE
+            ITOTALE = iimp1 + iimp2 + iimp3 + iimp4
+            Dim TOTFORMATTATOt As String = ITOTALE.ToString.Substring(0, ITOTALE.ToString.IndexOf(",") + 2)
+            Dim totpart As String = ""
+            Dim vd() As String = Split(ITOTALE, ",")
+            If UBound(vd) = 1 Then
+                If TOTFORMATTATOt.LastIndexOf(",") = TOTFORMATTATOt.Length - 2 Then
                     X = 10
-                    If CStr(RIGHEFATTURATE).LastIndexOf(",") = CStr(RIGHEFATTURATE).Length - 2 Then Y = "0" Else Y = ""
-                ElseIf St2.LastIndexOf(",") = St2.Length - 1 Then
+                    If CStr(ITOTALE).LastIndexOf(",") = CStr(ITOTALE).Length - 2 Then y = "0" Else y = ""
+                ElseIf TOTFORMATTATOt.LastIndexOf(",") = TOTFORMATTATOt.Length - 1 Then
                     X = 20
-                    Y = "00"
+                    y = "00"
                 Else
-                    Y = ""
+                    y = ""
+                End If
+
+            Else
+                X = 0
+                y = ",00"
+            End If
+            e.Graphics.DrawString(ITOTALE & y, FONT10, Brushes.Black, 250 - (Int(TOTFORMATTATOt.ToString.Length) * 5) + X, 807)
+            'TOTALE
+
+            TOTALE = IMPONE1 + IMPONE2 + IMPONE3 + IMPONE4
+            Dim TOTFORMATTATO10 As String = TOTALE.ToString.Substring(0, TOTALE.ToString.IndexOf(",") + 2)
+            Dim totpar3 As String = ""
+            Dim ve() As String = Split(TOTALE, ",")
+            If UBound(ve) = 1 Then
+                If TOTFORMATTATO10.LastIndexOf(",") = TOTFORMATTATO10.Length - 2 Then
+                    X = 10
+                    If CStr(TOTALE).LastIndexOf(",") = CStr(TOTALE).Length - 2 Then y = "0" Else y = ""
+                ElseIf TOTFORMATTATO10.LastIndexOf(",") = TOTFORMATTATO10.Length - 1 Then
+                    X = 20
+                    y = "00"
+                Else
+                    y = ""
                 End If
             Else
                 X = 0
-                Y = ",00"
+                y = ",00"
             End If
-            e.Graphics.DrawString(RIGHEFATTURATE & Y, NT, Brushes.Black, 250 - Int(St2.ToString.Length) * 5 + X, 807)
+            e.Graphics.DrawString(TOTALE & y, FONT10, Brushes.Black, 90 - (Int(TOTFORMATTATO10.ToString.Length) * 5) + X, 807)
 
-
-            Dim Netto As Object
-            Netto = (FP1 + FP2 + FP3 + FP4)
-            Fnetto = Netto.ToString.Substring(0, Netto.ToString.IndexOf(",") + 2)
-            If UBound(Split(Netto, ",")) = 1 Then
-                If Fnetto.LastIndexOf(",") = Fnetto.Length - 2 Then
+            'totale documento
+            Dim TOTFORMATTATO12 As String = ""
+            ' Total due is TOTALE - ITOTALE plus the three charges. For example, 122 - 100 + 2 + 0
+            ' + 0 = 24. CDbl reads the text in the current culture; an empty box counts as 0, and non-numeric text
+            ' raises an error that jumps to L0, so the totals after this point are not drawn.
+            TOTALEDOVUTO = TOTALE - ITOTALE + If(TextBox15.Text = "", 0, CDbl(TextBox15.Text) * 1) + If(TextBox16.Text = "", 0, CDbl(TextBox16.Text) * 1) + If(TextBox17.Text = "", 0, CDbl(TextBox17.Text) * 1)
+            TOTFORMATTATO12 = TOTALEDOVUTO.ToString.Substring(0, TOTALEDOVUTO.ToString.IndexOf(",") + 2)
+            Dim vg() As String = Split(TOTALEDOVUTO, ",")
+            If UBound(vg) = 1 Then
+                If TOTFORMATTATO12.LastIndexOf(",") = TOTFORMATTATO12.Length - 2 Then
                     X = 10
-                    If CStr(Netto).LastIndexOf(",") = CStr(Netto).Length - 2 Then Y = "0" Else Y = ""
-                ElseIf Fnetto.LastIndexOf(",") = Fnetto.Length - 1 Then
+                    If CStr(TOTALEDOVUTO).LastIndexOf(",") = CStr(TOTALEDOVUTO).Length - 2 Then y = "0" Else y = ""
+                ElseIf TOTFORMATTATO12.LastIndexOf(",") = TOTFORMATTATO12.Length - 1 Then
                     X = 20
-                    Y = "00"
+                    y = "00"
                 Else
-                    Y = ""
+                    y = ""
                 End If
             Else
                 X = 0
-                Y = ",00"
+                y = ",00"
             End If
-            e.Graphics.DrawString(Netto & Y, NT, Brushes.Black, 90 - Int(Fnetto.ToString.Length) * 5 + X, 807)
-            ' ****************************************************************************
+            e.Graphics.DrawString(TOTALEDOVUTO & y, FONT10, Brushes.Black, 700 - (Int(TOTALEDOVUTO.ToString.Length) * 5) + X, 807)
 
-            Dim Totfatt As Double
-            ' Multiplying by 1 converts the text boxes to numbers using the current culture.
-            ' An empty box counts as 0; non-numeric text raises an error and goes to L0. For
-            ' example, 300 - 50 + 10 + 0 + 5 = 265.
-            Totfatt = (Netto - RIGHEFATTURATE) + If(TextBox15.Text = "", 0, TextBox15.Text * 1) + If(TextBox16.Text = "", 0, TextBox16.Text * 1) + If(TextBox17.Text = "", 0, TextBox17.Text * 1)
-
-            FTotfatt = Totfatt.ToString.Substring(0, Totfatt.ToString.IndexOf(",") + 2)
-            If UBound(Split(Totfatt, ",")) = 1 Then
-
-                If FTotfatt.LastIndexOf(",") = FTotfatt.Length - 2 Then
-
+            'iva5
+            Dim iimp5 As Double = IVALORE1 + IVALORE2 + IVALORE3 + IVALORE4
+            Dim TOTFORMATTATO11 As String = iimp5.ToString.Substring(0, iimp5.ToString.IndexOf(",") + 2)
+            Dim totpar5 As String = ""
+            Dim vf() As String = Split(iimp5, ",")
+            If UBound(vf) = 1 Then
+                If TOTFORMATTATO11.LastIndexOf(",") = TOTFORMATTATO11.Length - 2 Then
                     X = 10
-                    If CStr(Totfatt).LastIndexOf(",") = CStr(Totfatt).Length - 2 Then Y = "0" Else Y = ""
-                ElseIf FTotfatt.LastIndexOf(",") = FTotfatt.Length - 1 Then
+                    If CStr(iimp5).LastIndexOf(",") = CStr(iimp5).Length - 2 Then y = "0" Else y = ""
+                ElseIf TOTFORMATTATO11.LastIndexOf(",") = TOTFORMATTATO11.Length - 1 Then
                     X = 20
-                    Y = "00"
+                    y = "00"
                 Else
-                    Y = ""
+                    y = ""
                 End If
+
             Else
                 X = 0
-                Y = ",00"
+                y = ",00"
             End If
+            e.Graphics.DrawString(iimp5 & y, FONT10, Brushes.Black, 595 - (Int(TOTFORMATTATO11.ToString.Length) * 5) + X, 840)
 
-            e.Graphics.DrawString(Totfatt & Y, NT, Brushes.Black, 700 - Int(Totfatt.ToString.Length) * 5 + X, 807)
-
-            ' *****************************************************************************
-            ' Codice originario TOTALE IVA
-            Dim TotaleIva As Double
-            ' This is the sum of the four rounded per-rate taxes, so it can differ by cents
-            ' from computing the tax on the overall total.
-            TotaleIva = Castelletto1 + Castelletto2 + Castelletto3 + Castelletto4
-            Dim Ftotiva As String
-            Ftotiva = TotaleIva.ToString.Substring(0, TotaleIva.ToString.IndexOf(",") + 2)
-            If UBound(Split(TotaleIva, ",")) = 1 Then
-                If Ftotiva.LastIndexOf(",") = Ftotiva.Length - 2 Then
-                    X = 10
-                    If CStr(TotaleIva).LastIndexOf(",") = CStr(TotaleIva).Length - 2 Then Y = "0" Else Y = ""
-                ElseIf Ftotiva.LastIndexOf(",") = Ftotiva.Length - 1 Then
-                    X = 20
-                    Y = "00"
-                Else
-                    Y = ""
-                End If
-            Else
-                X = 0
-                Y = ",00"
-            End If
-            e.Graphics.DrawString(TotaleIva & Y, NT, Brushes.Black, 595 - Int(Ftotiva.ToString.Length) * 5 + X, 840)
-
-            ' Codice originario TOTALE FATTURA
-
-            Dim TOTFAT As Object
-            TOTFAT = (Totfatt + TotaleIva)
-            ' The printed grand total is the value at column 1, row 0 of DataGridView3.
-            TOTFAT = DataGridView3.Item(1, 0).Value
-            If UBound(Split(TOTFAT, ",")) = 1 Then
+            ' This value is taken from the first row of DataGridView3 and printed as it is,
+            ' because it is not computed here.
+            Dim totpar As String = CStr(DataGridView3(1, 0).Value)
+            If UBound(Split(totpar, ",")) = 1 Then
                 X = 20
-                Y = ""
+                y = ""
+
             Else
                 X = 0
-                Y = ",00"
+                y = ",00"
             End If
-            e.Graphics.DrawString(TOTFAT & Y, NT, Brushes.Black, 700 - Int(TOTFAT.ToString.Length) * 5 + X, 840)
+            e.Graphics.DrawString(totpar & y, FONT10, Brushes.Black, 700 - (totpar.ToString.Length * 5) + X, 840)
+
+            'bollo
 
             If UBound(Split(TextBox15.Text, ",")) = 1 Then
                 If TextBox15.Text.LastIndexOf(",") = TextBox15.Text.Length - 2 Then
                     X = 10
-                    Y = "0"
+                    y = "0"
                 ElseIf TextBox15.Text.LastIndexOf(",") = TextBox15.Text.Length - 1 Then
                     X = 20
-                    Y = "00"
+                    y = "00"
                 Else
-                    Y = ""
+                    y = ""
                 End If
             Else
                 X = 0
-                Y = ",00"
+                y = ",00"
             End If
-
-            e.Graphics.DrawString(TextBox15.Text & Y, NT, Brushes.Black, 100, 840)
-
+            e.Graphics.DrawString(TextBox15.Text & y, FONT10, Brushes.Black, 100, 840)
             If UBound(Split(TextBox16.Text, ",")) = 1 Then
                 If TextBox16.Text.LastIndexOf(",") = TextBox16.Text.Length - 2 Then
                     X = 10
-                    Y = "0"
+                    y = "0"
                 ElseIf TextBox16.Text.LastIndexOf(",") = TextBox16.Text.Length - 1 Then
                     X = 20
-                    Y = "00"
+                    y = "00"
                 Else
-                    Y = ""
+                    y = ""
                 End If
             Else
                 X = 0
-                Y = ",00"
+                y = ",00"
             End If
-
-            e.Graphics.DrawString(TextBox16.Text & Y, NT, Brushes.Black, 250, 840)
-
+            e.Graphics.DrawString(TextBox16.Text & y, FONT10, Brushes.Black, 250, 840)
             If UBound(Split(TextBox17.Text, ",")) = 1 Then
                 If TextBox17.Text.LastIndexOf(",") = TextBox17.Text.Length - 2 Then
                     X = 10
-                    Y = "0"
+                    y = "0"
                 ElseIf TextBox17.Text.LastIndexOf(",") = TextBox17.Text.Length - 1 Then
                     X = 20
-                    Y = "00"
+                    y = "00"
                 Else
-                    Y = ""
+                    y = ""
                 End If
             Else
                 X = 0
-                Y = ",00"
+                y = ",00"
             End If
-
-            e.Graphics.DrawString(TextBox17.Text & Y, NT, Brushes.Black, 430, 840)
-
+            e.Graphics.DrawString(TextBox17.Text & y, FONT10, Brushes.Black, 430, 840)
+            ' On the last page no further page is requested, and the counters are reset for the
+            ' next print.
             e.HasMorePages = False
             STARTC = 0
             ENDC = 0
             NumPagParziale = 1
-            NumeroRighe = 0
-            For I = 0 To Me.DataGridView1.Rows.Count - 1
-                ' NumeroRighe is rebuilt as the printed-line total, with (length - 1) \ 35 + 1
-                ' lines per grid row. For example, a 50-character description counts 2 lines.
-                NumeroRighe += (Me.DataGridView1.Rows(I).Cells(3).Value.ToString.Length - 1) \ 35 + 1
-            Next
-            ' The 0.01 keeps an exact multiple from adding an empty page. With 20 lines per
-            ' page, 40 lines give Int(2.99) = 2 pages and 41 lines give Int(3.04) = 3.
-            NumPagine = Int(1 + (NumeroRighe / RigheAssegnatePerPagina - 0.01))
+            NumeroRighe = DataGridView1.Rows.Count
+            ' The page count rounds up at multiples of 20. Twenty rows give 1 + Int(0,99) = 1 and
+            ' 21 rows give 1 + Int(1,04) = 2. Zero rows give 1 + Int(-0,01) = 0, because Int
+            ' rounds toward minus infinity.
+            NumPagine = 1 + Int((DataGridView1.Rows.Count / 20) - 0.01)
             RIGHEfatte = 0
-            RigaI = 0
+
         Else
-            ' STARTC and ENDC keep their values, so the next call continues where this page
-            ' stopped.
+            'FINE pagina
             e.HasMorePages = True
+            ' Only NumPagParziale moves here, and the next call picks up at ENDC.
             NumPagParziale += 1
         End If
 
-
+' After an error, HasMorePages keeps its default of False, so printing ends with the partial page.
 L0:
         ' Both paths close the readers and the connection and free the fonts of the page.
-        If Not RS1 Is Nothing AndAlso Not RS1.IsClosed Then RS1.Close()
-        If Not RS2 Is Nothing AndAlso Not RS2.IsClosed Then RS2.Close()
-        If objConnection.State = ConnectionState.Open Then objConnection.Close()
-        NF.Dispose()
-        NT.Dispose()
-        NS.Dispose()
-        NR.Dispose()
-        NTit.Dispose()
-        NIva.Dispose()
-        ' A normal run also reaches L0. Err.Number is then 0, and nothing is shown or logged.
+        If Not rsp Is Nothing AndAlso Not rsp.IsClosed Then rsp.Close()
+        If Not reader Is Nothing AndAlso Not reader.IsClosed Then reader.Close()
+        If objConnection.State = ConnectionState.Open Then
+            objConnection.Close()
+        End If
+        FONT8.Dispose()
+        FONT10.Dispose()
+        FONT11B.Dispose()
+        FONT11.Dispose()
+        FONT16B.Dispose()
+        FONT7B.Dispose()
         If Err.Number <> 0 Then
+            ' The paging state is reset as at the end of a job, so the next print starts again at page 1.
             STARTC = 0
             ENDC = 0
             NumPagParziale = 1
+            NumeroRighe = DataGridView1.Rows.Count
+            NumPagine = 1 + Int((DataGridView1.Rows.Count / 20) - 0.01)
             RIGHEfatte = 0
-            RigaI = 0
-            MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
-            ' ....Procedure per l'eventuale tracciatura dell'errore su file di log.
-            Dim fErrore As String = Application.StartupPath & "\Error.log"
-            ' AppendAllText creates Error.log next to the executable if it does not exist yet,
-            ' and adds one line per error.
-            System.IO.File.AppendAllText(fErrore, Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
+            MsgBox("Unexpected error" & Err.Number.ToString() & " in Form " & Me.Name.ToString() & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
+            Dim ErrFile As String = Application.StartupPath & "\Error.log"
+            ' Each error appends one line with the date, time, error number, Erl and description
+            ' to Error.log next to the executable.
+            System.IO.File.AppendAllText(ErrFile, DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - " & "Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString() & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
         End If
-
-
     End Sub
-
 End Class

@@ -1,735 +1,586 @@
-Imports System.IO
 Imports MySql.Data.MySqlClient
-
+Imports System.IO
 Partial Public Class zDelRicevutaFiscale
     Inherits System.Windows.Forms.Form
 
-    ''' <summary>
-    ''' This is called once for each printed page. The paging state (NumPagParziale, NumPagine,
-    ''' STARTC, ENDC, RigaI, RIGHEfatte) lives outside this method and carries from one page to the
-    ''' next.
-    ''' </summary>
-    Private Sub PrintDocument1_PrintPage(ByVal sender As System.Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument1.PrintPage
-        ' Before the On Error GoTo below, errors are passed over silently. A failed connection
-        ' open or a missing background image does not stop the page.
+    Private Sub PrintDocument2_PrintPage(sender As Object, e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument2.PrintPage
+
         On Error Resume Next
-        Dim DataAttuale As Date
-        Dim italic16 As Font
-        Dim VirgolaOK As Integer
-        Dim VirgolaPV As String
-        Dim senderComm As New MySqlCommand
-        Dim FontGrandeGrassetto As Font
-        Dim FontGrande As Font
-        Dim FontMedio As Font
-        Dim FontSottileGrassetto As Font
-        Dim FontSottile As Font
-        Dim strQuery As String
-        Dim LogoCln As String
-        Dim myWriteData As MySqlCommand
-        Dim rdr As MySqlDataReader
-        Dim RIGHEcorpo As Integer
-        Dim CarDaMostrare As Integer
+        Dim xCMD As New MySqlCommand
+        Dim imporspedsenzaiva As Double
+        Dim iscad As Double
+        Dim scadiva As Double
+        Dim sispediva As Double
+        Dim impranoreiva As Double
+        Dim totimpnonsogg As Double
+        Dim totimponib As Double
+        Dim ritesentige As Double
+        Dim rites10perc As Double
+        Dim rites22perc As Double
+        Dim ritesaliq As Double
+        Dim totalespto As Double
+        Dim Varesp As String
+        Dim varimponib As String
+        Dim varimpsospeso, varimponoiva As String
+        Dim attnonsoptr, totiva As Double
+        Dim attesaimpon, Attesaimponib As String
+        Dim total As Object
+        Dim TotaleFattura As String
+        Dim variva As Double
+        Dim Data As DateTime
+        Dim gTotaleImponibile As Object
 
+        Dim MYCOMMAND_logo As MySqlCommand
+        Dim BEPRO_logo As MySqlDataReader
+        Dim c1font As New Font("Arial", 8)
+        Dim c2font As New Font("Arial", 10)
+        Dim c3font As New Font("Arial", 11, FontStyle.Bold)
+        Dim c4font As New Font("Arial", 10)
+        Dim c5font As New Font("Arial", 16, FontStyle.Bold)
+        Dim c6font As New Font("Arial", 7, FontStyle.Bold)
 
-        '************************************
-        '*** APERTURA CONNESSIONE DATABASE
-        '************************************
+        ' The connection is opened for this page and closed again at the end of the page, by L0
+        ' after an error.
         If objConnection.State = ConnectionState.Closed Then
-            ' The connection is closed again at the end of every page, so each page opens it
-            ' afresh.
             objConnection.Open()
         End If
 
-        senderComm.Connection = objConnection
+        xCMD.Connection = objConnection
+        Dim Span As Integer = 0
 
-        VirgolaOK = 0
+        ''''''''''''''''
+        ''Stampo Logo''
+        ''''''''''''''''
 
-        FontSottile = New Font("Arial", 8)
-        FontMedio = New Font("Arial", 10)
-        FontGrandeGrassetto = New Font("Arial", 11, FontStyle.Bold)
-        FontSottileGrassetto = New Font("Arial", 10)
-        italic16 = New Font("Arial", 16, FontStyle.Bold)
-        ' FontGrande is 7 pt bold and FontSottileGrassetto is plain 10 pt. Layout is based on
-        ' these sizes, not on their names.
-        FontGrande = New Font("Arial", 7, FontStyle.Bold)
-
-        ' The background form is drawn first, so all later text sits on top of it.
         e.Graphics.DrawImage(ArcImg.PictureBox1.Image, 0, 0, 800, 1200)
-
-
-        'Inizio Query
-
+        ' Up to here errors are ignored, so a failure drawing the background image does not stop
+        ' the page. From here any error jumps to L0, skipping the paging updates below.
         On Error GoTo L0
 
-        ' From here on, any error jumps to L0, where it is shown and logged, and where the reader
-        ' and the connection are closed. The rest of the page is skipped, with HasMorePages.
-        strQuery = "Select * FROM DatiFatture"
-        myWriteData = New MySqlCommand(strQuery, objConnection)
+        Dim sQL_MX As String = "Select * FROM DatiFatture"
+        MYCOMMAND_logo = New MySqlCommand(sQL_MX, objConnection)
+        BEPRO_logo = MYCOMMAND_logo.ExecuteReader()
+        ' Only the first row of DatiFatture is read. Column 10 holds the logo path and columns 1
+        ' to 9 the header lines.
+        BEPRO_logo.Read()
 
-        ' Only the first row of DatiFatture is read. The fields are read by position from Select
-        ' *, so the column order of the table must not change. Column 10 is the logo path.
-        rdr = myWriteData.ExecuteReader
-        rdr.Read()
-        LogoCln = rdr(10)
-
-        ' With a logo file, the header uses the small font below the logo (y 111-151). Without
-        ' one, it uses the larger bold font at the top (y 20-120).
-        If File.Exists(LogoCln) Then
-            Dim LogoImg As Image = Image.FromFile(LogoCln)
+        Dim Immagine As String = BEPRO_logo.Item(10)
+        ' With a logo file the company lines go under the image in the small bold font. Without
+        ' one they take the top of the page in the larger bold font.
+        If File.Exists(Immagine) Then
+            Dim LogoImg As System.Drawing.Image = System.Drawing.Image.FromFile(Immagine)
             e.Graphics.DrawImage(LogoImg, 40, 10, 200, 100)
             LogoImg.Dispose()
-            'Ditta Mittente
-            strQuery = rdr(1).ToString
-            e.Graphics.DrawString(strQuery, FontGrande, Brushes.Black, 40, 111)
-            'Indirizzo Mittente
-            strQuery = rdr(2).ToString & "   N° " & rdr(3).ToString
-            e.Graphics.DrawString(strQuery, FontGrande, Brushes.Black, 40, 121)
-            'CAP Citta Provincia
-            strQuery = "CAP " & rdr(4).ToString & " - " & rdr(5).ToString & " - " & rdr(6).ToString
-            e.Graphics.DrawString(strQuery, FontGrande, Brushes.Black, 40, 131)
-            'Piva e CF
-            strQuery = "Piva " & rdr(7).ToString & " - CF " & rdr(8).ToString
-            e.Graphics.DrawString(strQuery, FontGrande, Brushes.Black, 40, 141)
-            'telefono
-            strQuery = rdr(9).ToString
-            e.Graphics.DrawString(strQuery, FontGrande, Brushes.Black, 40, 151)
+            Dim aa As String
+            aa = BEPRO_logo.Item(1).ToString
+            e.Graphics.DrawString(aa, c6font, Brushes.Black, 40, 111)
+            aa = BEPRO_logo.Item(2).ToString + "   " + "N° " + BEPRO_logo.Item(3).ToString
+            e.Graphics.DrawString(aa, c6font, Brushes.Black, 40, 121)
+            aa = "CAP " + BEPRO_logo.Item(4).ToString + " - " + BEPRO_logo.Item(5).ToString + " - " + BEPRO_logo.Item(6).ToString
+            e.Graphics.DrawString(aa, c6font, Brushes.Black, 40, 131)
+            aa = "Piva " + BEPRO_logo.Item(7).ToString + " - CF " + BEPRO_logo.Item(8).ToString
+            e.Graphics.DrawString(aa, c6font, Brushes.Black, 40, 141)
+            aa = BEPRO_logo.Item(9).ToString
+            e.Graphics.DrawString(aa, c6font, Brushes.Black, 40, 151)
         Else
-            'Ditta Mittente
-            strQuery = rdr(1).ToString
-            e.Graphics.DrawString(strQuery, FontGrandeGrassetto, Brushes.Black, 40, 20)
-            'Indirizzo Mittente
-            strQuery = rdr(2).ToString & "   N° " & rdr(3).ToString
-            e.Graphics.DrawString(strQuery, FontGrandeGrassetto, Brushes.Black, 40, 45)
-            'CAP Citta Provincia
-            strQuery = "CAP " & rdr(4).ToString & " - " & rdr(5).ToString & " - " & rdr(6).ToString
-            e.Graphics.DrawString(strQuery, FontGrandeGrassetto, Brushes.Black, 40, 70)
-            'Piva e CF
-            strQuery = "Piva " & rdr(7).ToString & " - CF " & rdr(8).ToString
-            e.Graphics.DrawString(strQuery, FontGrandeGrassetto, Brushes.Black, 40, 95)
-            'telefono
-            strQuery = rdr(9).ToString
-            e.Graphics.DrawString(strQuery, FontGrandeGrassetto, Brushes.Black, 40, 120)
+            Dim A As String
+            A = BEPRO_logo.Item(1).ToString
+            e.Graphics.DrawString(A, c3font, Brushes.Black, 40, 20)
+            A = BEPRO_logo.Item(2).ToString + "   " + "N° " + BEPRO_logo.Item(3).ToString
+            e.Graphics.DrawString(A, c3font, Brushes.Black, 40, 45)
+            A = "CAP " + BEPRO_logo.Item(4).ToString + " - " + BEPRO_logo.Item(5).ToString + " - " + BEPRO_logo.Item(6).ToString
+            e.Graphics.DrawString(A, c3font, Brushes.Black, 40, 70)
+            A = "Piva " + BEPRO_logo.Item(7).ToString + " - CF " + BEPRO_logo.Item(8).ToString
+            e.Graphics.DrawString(A, c3font, Brushes.Black, 40, 95)
+            A = BEPRO_logo.Item(9).ToString
+            e.Graphics.DrawString(A, c3font, Brushes.Black, 40, 120)
+        End If
+        BEPRO_logo.Close()
+
+
+        '''''''''''''''
+        ''Stampo Testo
+        '''''''''''''''
+        '========Intestazione============
+        Dim A4 As String
+        A4 = TextBox20.Text + " " + TextBox19.Text + " " + TextBox21.Text
+        e.Graphics.DrawString(A4, c2font, Brushes.Black, 450, 40)
+        A4 = "Via " + TextBox4.Text + " N° " + TextBox5.Text
+        e.Graphics.DrawString(A4, c2font, Brushes.Black, 450, 60)
+        A4 = TextBox7.Text + " - " + TextBox3.Text + " (" + TextBox22.Text + ")"
+        e.Graphics.DrawString(A4, c2font, Brushes.Black, 450, 80)
+
+        '========SecondaRigorizzazione============
+        A4 = TextBox8.Text
+        e.Graphics.DrawString(A4, c2font, Brushes.Black, 505, 175)
+
+        A4 = TextBox9.Text
+        e.Graphics.DrawString(A4, c1font, Brushes.Black, 640, 175)
+
+        ' The date text is converted to DateTime and back to text through the current culture, so
+        ' the day/month/year order must match it.
+        Data = GIORNO & "/" & ComboBox9.Text & "/" & ComboBox1.Text
+        A4 = "Ricevuta Fiscale"
+        e.Graphics.DrawString(A4, c2font, Brushes.Black, 40, 175)
+        A4 = ComboBox7.Text
+        e.Graphics.DrawString(A4, c2font, Brushes.Black, 210, 175)
+        A4 = Data
+        e.Graphics.DrawString(A4, c2font, Brushes.Black, 280, 175)
+
+        ' Prints the page counter as current/total.
+        A4 = NumPagParziale & "/" & NumPagine
+        e.Graphics.DrawString(A4, c2font, Brushes.Black, 375, 175)
+
+        A4 = ComboBox4.Text
+        e.Graphics.DrawString(A4, c2font, Brushes.Black, 40, 240)
+
+        If TextBox23.Text <> "" Then
+            A4 = "N° sc: " + TextBox23.Text
+            e.Graphics.DrawString(A4, c2font, Brushes.Black, 40, 205)
         End If
 
-        ' A connection can have only one open reader, so the reader is closed once the header is
-        ' drawn.
-        rdr.Close()
-        '**************************************
-        'Dati Cliente
-        '**************************************
-        'Nome
-        strQuery = TextBox20.Text & " " & TextBox19.Text & " " & TextBox21.Text
-        e.Graphics.DrawString(strQuery, FontMedio, Brushes.Black, 450, 40)
-        'Indirizzo
-        strQuery = "Via " & TextBox4.Text & " N° " & TextBox5.Text
-        e.Graphics.DrawString(strQuery, FontMedio, Brushes.Black, 450, 60)
-        'Località
-        strQuery = TextBox7.Text & " - " & TextBox3.Text & " (" & TextBox22.Text & ")"
-        e.Graphics.DrawString(strQuery, FontMedio, Brushes.Black, 450, 80)
-        'Cod Fisc
-        strQuery = TextBox8.Text
-        e.Graphics.DrawString(strQuery, FontMedio, Brushes.Black, 505, 175)
-        'P.Iva
-        strQuery = TextBox9.Text
-        e.Graphics.DrawString(strQuery, FontSottile, Brushes.Black, 640, 175)
+        '===========================ESEMPIO====================================================
 
-        ' The day/month/year string is parsed with the current culture's date order. An impossible
-        ' date raises an error and jumps to L0.
-        DataAttuale = CDate(GIORNO & "/" & ComboBox9.Text & "/" & ComboBox1.Text)
-        strQuery = "Ricevuta Fiscale"
-        e.Graphics.DrawString(strQuery, FontMedio, Brushes.Black, 40, 175)
-
-        'Tipo Pagamento
-        strQuery = ComboBox7.Text
-        e.Graphics.DrawString(strQuery, FontMedio, Brushes.Black, 210, 175)
-
-        'Data Documento
-        strQuery = DataAttuale
-        ' A date with no time part turns into date-only text.
-        e.Graphics.DrawString(strQuery, FontMedio, Brushes.Black, 280, 175)
-
-        'Data n° Pag
-        strQuery = NumPagParziale & "/" & NumPagine
-        ' The page number prints as current page over total, for example "2/3".
-        e.Graphics.DrawString(strQuery, FontMedio, Brushes.Black, 375, 175)
-
-        strQuery = ComboBox4.Text 'CAMPO SCONTO
-        e.Graphics.DrawString(strQuery, FontMedio, Brushes.Black, 40, 240)
-
-        'NUm sc
-        If Not TextBox23.Text = "" Then
-            strQuery = "N° sc: " & TextBox23.Text
-            e.Graphics.DrawString(strQuery, FontMedio, Brushes.Black, 40, 205)
+        If ComboBox6.Visible = True Then
+            ' Printed on every page while ComboBox6 is visible.
+            A4 = "Iva Esente per " + ComboBox6.Text + " : " + TextBox13.Text
+            e.Graphics.DrawString(A4, c2font, Brushes.Black, 40, 963)
         End If
 
+        '=========Fine Intestazione=========
 
-        ' The exemption note prints only while ComboBox6 is visible.
-        If ComboBox6.Visible Then
-            strQuery = "Iva Esente per " & ComboBox6.Text & " : " & TextBox13.Text
-            e.Graphics.DrawString(strQuery, FontMedio, Brushes.Black, 40, 963)
-        End If
-
-
-        '**************************************************************************
-        '*** Stampa del Corpo della fattura
-        '**************************************************************************
         If NumPagParziale >= NumPagine Then
+            ' STARTC and ENDC carry over between PrintPage calls. Each page starts where the
+            ' previous one ended and takes 20 more rows, while the last page runs up to
+            ' NumeroRighe.
             STARTC = ENDC
             ENDC = NumeroRighe
         Else
             STARTC = ENDC
-            ENDC = ENDC + RigheAssegnatePerPagina
+            ENDC = ENDC + 20
         End If
-
-        ' t counts printed lines, not grid rows, and RigaI counts grid rows across all pages. The
-        ' y offset takes away the lines of the earlier pages, so each page starts at y 280. For
-        ' example, with 20 lines per page, t = 20 on page 2 gives 280 + 500 - 500 = 280.
-        For t = STARTC To ENDC - 1
+        For r = STARTC To ENDC - 1
+            ' RIGHEfatte counts the rows already drawn, so a row is skipped once that count
+            ' reaches NumeroRighe.
             If RIGHEfatte - 1 < NumeroRighe - 1 Then
-
-
-                'Stampo Codice
-                e.Graphics.DrawString(DataGridView1.Rows(RigaI).Cells(2).Value, FontMedio, Brushes.Black, 40, 280 + t * 25 - (NumPagParziale - 1) * RigheAssegnatePerPagina * 25)
-
-                'Stampo Descrizione
-                If DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length < 35 Then
-                    ' Descriptions under 35 characters fit on a single line.
-                    e.Graphics.DrawString(DataGridView1.Rows(RigaI).Cells(3).Value, FontMedio, Brushes.Black, 148, 280 + t * 25 - (NumPagParziale - 1) * RigheAssegnatePerPagina * 25)
-
-
-                    'Stampo Prezzo s.iva
-                    If UBound(Split(DataGridView1.Rows(RigaI).Cells(4).Value.ToString, ",", -1, CompareMethod.Binary), 1) = 1 Then
-                        ' A value with one comma is printed as it is and shifted 20 to the right.
-                        ' A value without a comma gets ",00". Text is right-aligned at about 5
-                        ' units per character, so "12" prints as "12,00" at x 570.
-                        VirgolaOK = 20
-                        VirgolaPV = ""
-                    Else
-                        VirgolaOK = 0
-                        VirgolaPV = ",00"
-                    End If
-
-                    e.Graphics.DrawString(DataGridView1.Rows(RigaI).Cells(4).Value & VirgolaPV, FontMedio, Brushes.Black, 580 - Int(DataGridView1.Rows(RigaI).Cells(4).Value.ToString.Length) * 5 + VirgolaOK, 280 + t * 25 - (NumPagParziale - 1) * RigheAssegnatePerPagina * 25)
-                    'Stampo Importo Netto s.iva  
-
-                    If UBound(Split(DataGridView1.Rows(RigaI).Cells(5).Value.ToString, ",", -1, CompareMethod.Binary), 1) = 1 Then
-                        VirgolaOK = 20
-                        VirgolaPV = ""
-                    Else
-                        VirgolaOK = 0
-                        VirgolaPV = ",00"
-                    End If
-
-                    e.Graphics.DrawString(DataGridView1.Rows(RigaI).Cells(5).Value & VirgolaPV, FontMedio, Brushes.Black, 700 - Int(DataGridView1.Rows(RigaI).Cells(5).Value.ToString.Length) * 5 + VirgolaOK, 280 + t * 25 - (NumPagParziale - 1) * RigheAssegnatePerPagina * 25)
-
-                    RIGHEfatte = RIGHEfatte + 1
-
+                ' Rows are 25 px apart and each page holds 20, so 500 px are taken off for every
+                ' earlier page. For example, row 23 on page 2 lands at 280 + 575 - 500 = 355, the
+                ' fourth line. The x of cells 0 and 1 moves 5 px left per character of cell 1,
+                ' which keeps the right edge near 460.
+                e.Graphics.DrawString(DataGridView1.Rows(r).Cells(0).Value & " " & DataGridView1.Rows(r).Cells(1).Value, c2font, Brushes.Black, 460 - Int(DataGridView1.Rows(r).Cells(1).Value.ToString.Length) * 5, 280 + (r * 25) - ((NumPagParziale - 1) * 20 * 25))
+                e.Graphics.DrawString(DataGridView1.Rows(r).Cells(2).Value, c2font, Brushes.Black, 40, 280 + (r * 25) - ((NumPagParziale - 1) * 20 * 25))
+                e.Graphics.DrawString(DataGridView1.Rows(r).Cells(3).Value, c2font, Brushes.Black, 148, 280 + (r * 25) - ((NumPagParziale - 1) * 20 * 25))
+                ' An amount with one comma is drawn as it is and pushed 20 px right. One with no
+                ' comma gets ",00" appended, so "12" prints as "12,00". This relies on the cell
+                ' text using a comma as decimal separator.
+                If UBound(Split(DataGridView1.Rows(r).Cells(4).Value.ToString, ",")) = 1 Then
+                    Span = 20
+                    Varesp = ""
                 Else
-
-                    ' This is the number of lines the description takes. For example, a
-                    ' 50-character text gives Int(50 / 35) + 1 = 2 lines: characters 0-34, then
-                    ' 35-49.
-                    RIGHEcorpo = (DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length - 1) \ 35 + 1
-
-                    CarDaMostrare = 0
-
-                    For a = 0 To RIGHEcorpo - 1
-
-                        ' A chunk is a full 35 characters only while more text follows it.
-                        ' Otherwise it takes the remainder: for 50 characters at a = 1, that is 50
-                        ' - 35 = 15 characters from index 35.
-                        If DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length > (a + 1) * 35 Then
-                            CarDaMostrare = 35
-
-                            e.Graphics.DrawString(DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Substring(35 * a, CarDaMostrare), FontMedio, Brushes.Black, 148, 280 + t * 25 - (NumPagParziale - 1) * RigheAssegnatePerPagina * 25)
-
-                            ' Moving t forward draws the next 35-character chunk 25 units lower
-                            ' and makes the outer For skip that line. After a full chunk t moves
-                            ' on, so the price and net amount print on the line of the last chunk.
-                            t = t + 1
-
-                        Else
-                            CarDaMostrare = DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length - a * 35
-
-                            e.Graphics.DrawString(DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Substring(35 * a, CarDaMostrare), FontMedio, Brushes.Black, 148, 280 + t * 25 - (NumPagParziale - 1) * RigheAssegnatePerPagina * 25)
-
-                        End If
-                    Next
-                    RIGHEfatte = RIGHEfatte + RIGHEcorpo
-                    'Stampo Prezzo s.iva
-                    If UBound(Split(DataGridView1.Rows(RigaI).Cells(4).Value.ToString, ",", -1, CompareMethod.Binary), 1) = 1 Then
-                        VirgolaOK = 20
-                        VirgolaPV = ""
-                    Else
-                        VirgolaOK = 0
-                        VirgolaPV = ",00"
-                    End If
-
-                    e.Graphics.DrawString(DataGridView1.Rows(RigaI).Cells(4).Value & VirgolaPV, FontMedio, Brushes.Black, 580 - Int(DataGridView1.Rows(RigaI).Cells(4).Value.ToString.Length) * 5 + VirgolaOK, 280 + t * 25 - (NumPagParziale - 1) * RigheAssegnatePerPagina * 25)
-                    'Stampo Importo Netto s.iva  
-
-                    If UBound(Split(DataGridView1.Rows(RigaI).Cells(5).Value.ToString, ",", -1, CompareMethod.Binary), 1) = 1 Then
-                        VirgolaOK = 20
-                        VirgolaPV = ""
-                    Else
-                        VirgolaOK = 0
-                        VirgolaPV = ",00"
-                    End If
-
-                    e.Graphics.DrawString(DataGridView1.Rows(RigaI).Cells(5).Value & VirgolaPV, FontMedio, Brushes.Black, 700 - Int(DataGridView1.Rows(RigaI).Cells(5).Value.ToString.Length) * 5 + VirgolaOK, 280 + t * 25 - (NumPagParziale - 1) * RigheAssegnatePerPagina * 25)
-
+                    Span = 0
+                    Varesp = ",00"
                 End If
+                ' Right-aligned by moving 5 px left per character, so "12" is drawn as "12,00" at
+                ' 580 - 10 = 570.
+                e.Graphics.DrawString(DataGridView1.Rows(r).Cells(4).Value & Varesp, c2font, Brushes.Black, 580 - Int(DataGridView1.Rows(r).Cells(4).Value.ToString.Length) * 5 + Span, 280 + (r * 25) - ((NumPagParziale - 1) * 20 * 25))
 
-                ' Cells(0) and Cells(1) print together and are right-aligned near x 460 by the
-                ' length of Cells(1).
-                e.Graphics.DrawString(DataGridView1.Rows(RigaI).Cells(0).Value & " " & DataGridView1.Rows(RigaI).Cells(1).Value, FontMedio, Brushes.Black, 460 - Int(DataGridView1.Rows(RigaI).Cells(1).Value.ToString.Length) * 5, 280 + t * 25 - (NumPagParziale - 1) * RigheAssegnatePerPagina * 25)
+                If UBound(Split(DataGridView1.Rows(r).Cells(5).Value.ToString, ",")) = 1 Then
+                    Span = 20
+                    Varesp = ""
+                Else
+                    Span = 0
+                    Varesp = ",00"
+                End If
+                e.Graphics.DrawString(DataGridView1.Rows(r).Cells(5).Value & Varesp, c2font, Brushes.Black, 700 - Int(DataGridView1.Rows(r).Cells(5).Value.ToString.Length) * 5 + Span, 280 + (r * 25) - ((NumPagParziale - 1) * 20 * 25))
 
+                RIGHEfatte = r + 1
             End If
 
-
-            ' RigaI moves on once per grid row, even when the description took several lines.
-            RigaI = RigaI + 1
-
         Next
-
-        'PIE PAGINA
-        'AZZERO DATI IVA
         If NumPagParziale >= NumPagine Then
 
 
-            ' The VAT breakdown and the totals are printed on the last page only.
-            Dim TOTALEIVA1, TOTALEIVA2, TOTALEIVA3, TOTALEIVA4 As Double
-            Dim TOTRIGHEIVA1, TOTRIGHEIVA2, TOTRIGHEIVA3, TOTRIGHEIVA4 As Double
-            Dim IVA1, IVA2, IVA3, IVA4 As Double
-            Dim TEMP1, TEMP2, TEMP3, TEMP4, TEMPFINALE As String
-            Dim TOTSTAMPA As Double
+            sispediva = 0
+            impranoreiva = 0
+            scadiva = 0
+            rites10perc = 0
+            attnonsoptr = 0
+            totiva = 0
+            iscad = 0
+            ritesaliq = 0
+            totalespto = 0
+            imporspedsenzaiva = 0
+            totimpnonsogg = 0
+            totimponib = 0
+            rites22perc = 0
+            Attesaimponib = ""
+            varimpsospeso = ""
 
-            TOTALEIVA1 = 0
-            TOTALEIVA2 = 0
-            TOTALEIVA3 = 0
-            TOTALEIVA4 = 0
-            IVA1 = 0
-            IVA2 = 0
-            IVA3 = 0
-            IVA4 = 0
-            TOTRIGHEIVA1 = 0
-            TOTSTAMPA = 0
-            TOTRIGHEIVA2 = 0
-            TOTRIGHEIVA3 = 0
-            TOTRIGHEIVA4 = 0
-            TEMP2 = ""
-            TEMPFINALE = ""
-
-
-            For i = 0 To DataGridView1.RowCount - 1
-
-                ' Rows are sorted into bands by matching the rate text in Cells(6) with FIVA1 to
-                ' FIVA4. Only the first matching Case runs, so if two rates are equal, only the
-                ' first band gets those rows.
-                Select Case DataGridView1.Rows(i).Cells(6).Value.ToString
-                    Case Is = FIVA1
-                        TOTALEIVA1 = TOTALEIVA1 + DataGridView1.Rows(i).Cells(5).Value 'RIPORTO CAMPO NETTO 
-                        TOTSTAMPA = TOTSTAMPA + DataGridView1.Rows(i).Cells(7).Value 'IMPONIBILE A NON IVATO
-                    Case Is = FIVA2
-                        TOTALEIVA2 = TOTALEIVA2 + DataGridView1.Rows(i).Cells(5).Value
-                        TOTRIGHEIVA2 = TOTRIGHEIVA2 + DataGridView1.Rows(i).Cells(7).Value 'IMPONIBILE A NON IVATO
-                    Case Is = FIVA3
-                        TOTALEIVA3 = TOTALEIVA3 + DataGridView1.Rows(i).Cells(5).Value
-                        TOTRIGHEIVA3 = TOTRIGHEIVA3 + DataGridView1.Rows(i).Cells(7).Value 'IMPONIBILE A NON IVATO
-                    Case Is = FIVA4
-                        TOTALEIVA4 = TOTALEIVA4 + DataGridView1.Rows(i).Cells(5).Value
-                        TOTRIGHEIVA4 = TOTRIGHEIVA4 + DataGridView1.Rows(i).Cells(7).Value 'IMPONIBILE A NON IVATO
+            ' Rows are grouped by matching cell 6 text against FIVA1 to FIVA4, and for each group
+            ' cell 5 and cell 7 are summed separately.
+            For r = 0 To DataGridView1.RowCount - 1
+                Select Case DataGridView1.Rows(r).Cells(6).Value.ToString
+                    Case FIVA1
+                        sispediva = sispediva + DataGridView1.Rows(r).Cells(5).Value
+                        imporspedsenzaiva = imporspedsenzaiva + DataGridView1.Rows(r).Cells(7).Value
+                    Case FIVA2
+                        impranoreiva = impranoreiva + DataGridView1.Rows(r).Cells(5).Value
+                        totimpnonsogg = totimpnonsogg + DataGridView1.Rows(r).Cells(7).Value
+                    Case FIVA3
+                        scadiva = scadiva + DataGridView1.Rows(r).Cells(5).Value
+                        totimponib = totimponib + DataGridView1.Rows(r).Cells(7).Value
+                    Case FIVA4
+                        rites10perc = rites10perc + DataGridView1.Rows(r).Cells(5).Value
+                        rites22perc = rites22perc + DataGridView1.Rows(r).Cells(7).Value
                 End Select
 
-                TOTRIGHEIVA1 = TOTRIGHEIVA1 + DataGridView1.Rows(i).Cells(7).Value
+                totalespto = totalespto + DataGridView1.Rows(r).Cells(7).Value
 
-                ' The breakdown is drawn once, on the last row, after all sums are complete. An
-                ' empty grid draws no breakdown at all.
-                If i = DataGridView1.RowCount - 1 Then
-
-                    'STAMPO DATI IVA SOTTO
-                    TEMP2 = TOTALEIVA1.ToString.Substring(0, TOTALEIVA1.ToString.IndexOf(",") + 2)
-
-                    ' TEMP2 is the text up to one digit after the comma, and it needs a comma as
-                    ' the decimal separator. A comma in the second-to-last place gets one "0" and
-                    ' a shift of 10. A comma in the last place gets "00" and a shift of 20. No
-                    ' comma gets ",00" and no shift.
-                    If UBound(Split(TOTALEIVA1, ",", -1, CompareMethod.Binary), 1) = 1 Then
-                        If TOTALEIVA1.ToString.LastIndexOf(",") = TOTALEIVA1.ToString.Length - 2 Then
-                            VirgolaOK = 10
-                            VirgolaPV = "0"
-                        ElseIf TEMP2.LastIndexOf(",") = TEMP2.Length - 1 Then
-                            VirgolaOK = 20
-                            VirgolaPV = "00"
+                ' The rate table is drawn once, when the loop reaches row ENDC - 1. On the last
+                ' page that is the final row, so the sums are complete by then.
+                If r = ENDC - 1 Then
+                    ' The substring keeps the text up to and including the first digit after the
+                    ' comma, so "12,55" gives "12,5". Its length sets the right-alignment offset.
+                    ' Without a comma IndexOf returns -1 and only the first character is kept.
+                    attesaimpon = sispediva.ToString.Substring(0, sispediva.ToString.IndexOf(",") + 2)
+                    If UBound(Split(sispediva, ",")) = 1 Then
+                        If sispediva.ToString.LastIndexOf(",") = sispediva.ToString.Length - 2 Then
+                            Span = 10
+                            Varesp = "0"
+                        ElseIf attesaimpon.LastIndexOf(",") = attesaimpon.Length - 1 Then
+                            Span = 20
+                            Varesp = "00"
                         Else
-                            VirgolaPV = ""
-
+                            Varesp = ""
                         End If
                     Else
-                        VirgolaOK = 0
-                        VirgolaPV = ",00"
+                        Span = 0
+                        Varesp = ",00"
                     End If
 
-                    ' ComboBox6 text is printed next to the rate of the first band.
-                    e.Graphics.DrawString(FIVA1 & "% " & ComboBox6.Text, FontMedio, Brushes.Black, 54, 873)
-                    e.Graphics.DrawString(TOTALEIVA1 & VirgolaPV, FontMedio, Brushes.Black, 210 - Int(TEMP2.ToString.Length) * 5 + VirgolaOK, 873)
+                    e.Graphics.DrawString(FIVA1 & "% " & ComboBox6.Text, c2font, Brushes.Black, 54, 873)
+                    e.Graphics.DrawString(sispediva & Varesp, c2font, Brushes.Black, 210 - Int(attesaimpon.ToString.Length) * 5 + Span, 873)
+                    Span = 0
+                    ' The FIVA1 rate always shows a zero tax, and that zero is also what
+                    ' attnonsoptr adds to variva.
+                    attnonsoptr = "0,00"
+                    e.Graphics.DrawString(attnonsoptr & ",00", c2font, Brushes.Black, 300 - Int(attnonsoptr.ToString.Length) * 5 + Span, 873)
 
-                    VirgolaOK = 0
-                    ' The first band always shows zero VAT. Since IVA1 stays 0, the VAT total at
-                    ' the bottom includes bands 2 to 4 only.
-                    IVA1 = CDbl("0,00")
-                    e.Graphics.DrawString(IVA1 & ",00", FontMedio, Brushes.Black, 300 - Int(IVA1.ToString.Length) * 5 + VirgolaOK, 873)
-                    'FINE RIG VALORIZZAZIONE PARZIALE
 
-                    TEMP1 = TOTALEIVA2.ToString.Substring(0, TOTALEIVA2.ToString.IndexOf(",") + 2)
+                    attesaimpon = impranoreiva.ToString.Substring(0, impranoreiva.ToString.IndexOf(",") + 2)
 
-                    If UBound(Split(TOTALEIVA2, ",", -1, CompareMethod.Binary), 1) = 1 Then
-                        If TOTALEIVA2.ToString.LastIndexOf(",") = TOTALEIVA2.ToString.Length - 2 Then
-                            VirgolaOK = 10
-                            VirgolaPV = "0"
-                        ElseIf TEMP1.LastIndexOf(",") = TEMP1.Length - 1 Then
-                            VirgolaOK = 20
-                            VirgolaPV = "00"
+                    If UBound(Split(impranoreiva, ",")) = 1 Then
+                        If impranoreiva.ToString.LastIndexOf(",") = impranoreiva.ToString.Length - 2 Then
+                            Span = 10
+                            Varesp = "0"
+                        ElseIf attesaimpon.LastIndexOf(",") = attesaimpon.Length - 1 Then
+                            Span = 20
+                            Varesp = "00"
                         Else
-                            VirgolaPV = ""
-
+                            Varesp = ""
                         End If
                     Else
-                        VirgolaOK = 0
-                        VirgolaPV = ",00"
+                        Span = 0
+                        Varesp = ",00"
                     End If
+                    e.Graphics.DrawString(FIVA2 & "%", c2font, Brushes.Black, 97, 895)
+                    e.Graphics.DrawString(impranoreiva & Varesp, c2font, Brushes.Black, 210 - Int(attesaimpon.ToString.Length) * 5 + Span, 895)
 
-                    e.Graphics.DrawString(FIVA2 & "%", FontMedio, Brushes.Black, 97, 895)
-                    e.Graphics.DrawString(TOTALEIVA2 & VirgolaPV, FontMedio, Brushes.Black, 210 - Int(TEMP1.ToString.Length) * 5 + VirgolaOK, 895)
-                    'VALORIZZAZIONE PARZIALE
-                    IVA2 = (TOTALEIVA2 - TOTRIGHEIVA2) / 100 * FIVA2
-                    ' The VAT is (net - Cells(7) sum) / 100 * rate, for example (150 - 50) / 100 *
-                    ' 22 = 22. It is rounded to 2 decimals with midpoints away from zero, so 0.125
-                    ' becomes 0.13, not 0.12.
-                    IVA2 = Math.Round(IVA2, 2, MidpointRounding.AwayFromZero)
-                    TEMP4 = IVA2.ToString.Substring(0, IVA2.ToString.IndexOf(",") + 2)
-                    If UBound(Split(IVA2, ",", -1, CompareMethod.Binary), 1) = 1 Then
-                        If IVA2.ToString.LastIndexOf(",") = IVA2.ToString.Length - 2 Then
-                            VirgolaOK = 10
-                            VirgolaPV = "0"
-                        ElseIf TEMP4.LastIndexOf(",") = TEMP4.Length - 1 Then
-                            VirgolaOK = 20
-                            VirgolaPV = "00"
+                    ' Tax for a rate is the difference of the cell 5 and cell 7 sums times the
+                    ' rate percent, rounded to cents with halves away from zero. For example, (122
+                    ' - 100) / 100 * 22 = 4,84.
+                    totiva = (impranoreiva - totimpnonsogg) / 100 * FIVA2
+                    totiva = Math.Round(totiva, 2, MidpointRounding.AwayFromZero)
+
+                    attesaimpon = totiva.ToString.Substring(0, totiva.ToString.IndexOf(",") + 2)
+                    If UBound(Split(totiva, ",")) = 1 Then
+                        If totiva.ToString.LastIndexOf(",") = totiva.ToString.Length - 2 Then
+                            Span = 10
+                            Varesp = "0"
+                        ElseIf attesaimpon.LastIndexOf(",") = attesaimpon.Length - 1 Then
+                            Span = 20
+                            Varesp = "00"
                         Else
-                            VirgolaPV = ""
+                            Varesp = ""
                         End If
                     Else
-                        VirgolaOK = 0
-                        VirgolaPV = ",00"
+                        Span = 0
+                        Varesp = ",00"
                     End If
 
-                    e.Graphics.DrawString(IVA2 & VirgolaPV, FontMedio, Brushes.Black, 300 - Int(TEMP4.ToString.Length) * 5 + VirgolaOK, 895)
-                    'FINE RIG VALORIZZAZIONE PARZIALE
+                    e.Graphics.DrawString(totiva & Varesp, c2font, Brushes.Black, 300 - Int(attesaimpon.ToString.Length) * 5 + Span, 895)
 
 
-                    TEMP1 = TOTALEIVA3.ToString.Substring(0, TOTALEIVA3.ToString.IndexOf(",") + 2)
-                    If UBound(Split(TOTALEIVA3, ",", -1, CompareMethod.Binary), 1) = 1 Then
-                        If TOTALEIVA3.ToString.LastIndexOf(",") = TOTALEIVA3.ToString.Length - 2 Then
-                            VirgolaOK = 10
-                            VirgolaPV = "0"
-                        ElseIf TEMP1.LastIndexOf(",") = TEMP1.Length - 1 Then
-                            VirgolaOK = 20
-                            VirgolaPV = "00"
+                    attesaimpon = scadiva.ToString.Substring(0, scadiva.ToString.IndexOf(",") + 2)
+                    If UBound(Split(scadiva, ",")) = 1 Then
+                        If scadiva.ToString.LastIndexOf(",") = scadiva.ToString.Length - 2 Then
+                            Span = 10
+                            Varesp = "0"
+                        ElseIf attesaimpon.LastIndexOf(",") = attesaimpon.Length - 1 Then
+                            Span = 20
+                            Varesp = "00"
                         Else
-                            VirgolaPV = ""
-
+                            Varesp = ""
                         End If
                     Else
-                        VirgolaOK = 0
-                        VirgolaPV = ",00"
+                        Span = 0
+                        Varesp = ",00"
                     End If
+                    e.Graphics.DrawString(FIVA3 & "%", c2font, Brushes.Black, 90, 917)
+                    e.Graphics.DrawString(scadiva & Varesp, c2font, Brushes.Black, 210 - Int(attesaimpon.ToString.Length) * 5 + Span, 917)
+                    iscad = (scadiva - totimponib) / 100 * FIVA3
+                    iscad = Math.Round(iscad, 2, MidpointRounding.AwayFromZero)
 
-                    e.Graphics.DrawString(FIVA3 & "%", FontMedio, Brushes.Black, 90, 917)
-                    e.Graphics.DrawString(TOTALEIVA3 & VirgolaPV, FontMedio, Brushes.Black, 210 - Int(TEMP1.ToString.Length) * 5 + VirgolaOK, 917)
-                    'VALORIZZAZIONE PARZIALE
-                    IVA3 = (TOTALEIVA3 - TOTRIGHEIVA3) / 100 * FIVA3
-                    IVA3 = Math.Round(IVA3, 2, MidpointRounding.AwayFromZero)
-                    TEMP1 = IVA3.ToString.Substring(0, IVA3.ToString.IndexOf(",") + 2)
-                    If UBound(Split(IVA3, ",", -1, CompareMethod.Binary), 1) = 1 Then
-                        If IVA3.ToString.LastIndexOf(",") = IVA3.ToString.Length - 2 Then
-                            VirgolaOK = 10
-                            VirgolaPV = "0"
-                        ElseIf TEMP1.LastIndexOf(",") = TEMP1.Length - 1 Then
-                            VirgolaOK = 20
-                            VirgolaPV = "00"
+                    varimponib = iscad.ToString.Substring(0, iscad.ToString.IndexOf(",") + 2)
+                    If UBound(Split(iscad, ",")) = 1 Then
+                        If iscad.ToString.LastIndexOf(",") = iscad.ToString.Length - 2 Then
+                            Span = 10
+                            Varesp = "0"
+                        ElseIf varimponib.LastIndexOf(",") = varimponib.Length - 1 Then
+                            Span = 20
+                            Varesp = "00"
                         Else
-                            VirgolaPV = ""
+                            Varesp = ""
                         End If
                     Else
-                        VirgolaOK = 0
-                        VirgolaPV = ",00"
+                        Span = 0
+                        Varesp = ",00"
                     End If
 
-                    e.Graphics.DrawString(IVA3 & VirgolaPV, FontMedio, Brushes.Black, 300 - Int(TEMP1.ToString.Length) * 5 + VirgolaOK, 917)
-                    'FINE RIG VALORIZZAZIONE PARZIALE
+                    e.Graphics.DrawString(iscad & Varesp, c2font, Brushes.Black, 300 - Int(varimponib.ToString.Length) * 5 + Span, 917)
 
+                    varimponoiva = rites10perc.ToString.Substring(0, rites10perc.ToString.IndexOf(",") + 2)
 
-                    TEMP3 = TOTALEIVA4.ToString.Substring(0, TOTALEIVA4.ToString.IndexOf(",") + 2)
-                    If UBound(Split(TEMP3, ",", -1, CompareMethod.Binary), 1) = 1 Then
-                        If TOTALEIVA4.ToString.LastIndexOf(",") = TOTALEIVA4.ToString.Length - 2 Then
-                            VirgolaOK = 10
-                            VirgolaPV = "0"
-                        ElseIf TEMP3.LastIndexOf(",") = TEMP3.Length - 1 Then
-                            VirgolaOK = 20
-                            VirgolaPV = "00"
+                    If UBound(Split(varimponoiva, ",")) = 1 Then
+                        If rites10perc.ToString.LastIndexOf(",") = rites10perc.ToString.Length - 2 Then
+                            Span = 10
+                            Varesp = "0"
+                        ElseIf varimponoiva.LastIndexOf(",") = varimponoiva.Length - 1 Then
+                            Span = 20
+                            Varesp = "00"
                         Else
-                            VirgolaPV = ""
-
+                            Varesp = ""
                         End If
                     Else
-                        VirgolaOK = 0
-                        VirgolaPV = ",00"
+                        Span = 0
+                        Varesp = ",00"
                     End If
+                    e.Graphics.DrawString(FIVA4 & "%", c2font, Brushes.Black, 90, 939)
+                    e.Graphics.DrawString(rites10perc & Varesp, c2font, Brushes.Black, 210 - Int(varimponoiva.ToString.Length) * 5 + Span, 939)
 
-                    e.Graphics.DrawString(FIVA4 & "%", FontMedio, Brushes.Black, 90, 939)
-                    e.Graphics.DrawString(TOTALEIVA4 & VirgolaPV, FontMedio, Brushes.Black, 210 - Int(TEMP3.ToString.Length) * 5 + VirgolaOK, 939)
-                    'VALORIZZAZIONE PARZIALE
-                    IVA4 = (TOTALEIVA4 - TOTRIGHEIVA4) / 100 * FIVA4
-                    IVA4 = Math.Round(IVA4, 2, MidpointRounding.AwayFromZero)
-                    TEMP4 = IVA4.ToString.Substring(0, IVA4.ToString.IndexOf(",") + 2)
-                    If UBound(Split(IVA4, ",", -1, CompareMethod.Binary), 1) = 1 Then
-                        If IVA4.ToString.LastIndexOf(",") = IVA4.ToString.Length - 2 Then
-                            VirgolaOK = 10
-                            VirgolaPV = "0"
-                        ElseIf TEMP4.LastIndexOf(",") = TEMP4.Length - 1 Then
-                            VirgolaOK = 20
-                            VirgolaPV = "00"
+                    ritesaliq = (rites10perc - rites22perc) / 100 * FIVA4
+                    ritesaliq = Math.Round(ritesaliq, 2, MidpointRounding.AwayFromZero)
+                    attesaimpon = ritesaliq.ToString.Substring(0, ritesaliq.ToString.IndexOf(",") + 2)
+                    If UBound(Split(ritesaliq, ",")) = 1 Then
+                        If ritesaliq.ToString.LastIndexOf(",") = ritesaliq.ToString.Length - 2 Then
+                            Span = 10
+                            Varesp = "0"
+                        ElseIf attesaimpon.LastIndexOf(",") = attesaimpon.Length - 1 Then
+                            Span = 20
+                            Varesp = "00"
                         Else
-                            VirgolaPV = ""
+                            Varesp = ""
                         End If
                     Else
-                        VirgolaOK = 0
-                        VirgolaPV = ",00"
+                        Span = 0
+                        Varesp = ",00"
                     End If
 
-                    e.Graphics.DrawString(IVA4 & VirgolaPV, FontMedio, Brushes.Black, 300 - Int(TEMP4.ToString.Length) * 5 + VirgolaOK, 939)
-                    'FINE RIG VALORIZZAZIONE PARZIALE
-
-
+                    e.Graphics.DrawString(ritesaliq & Varesp, c2font, Brushes.Black, 300 - Int(attesaimpon.ToString.Length) * 5 + Span, 939)
                 End If
-
-            Next i
-
-            ' The taxable total only adds rows whose rate matched one of the four bands, and it
-            ' replaces the running sum built in the loop.
-            TOTRIGHEIVA1 = TOTSTAMPA + TOTRIGHEIVA2 + TOTRIGHEIVA3 + TOTRIGHEIVA4
-            TEMP1 = TOTRIGHEIVA1.ToString.Substring(0, TOTRIGHEIVA1.ToString.IndexOf(",") + 2)
-            If UBound(Split(TOTRIGHEIVA1, ",", -1, CompareMethod.Binary), 1) = 1 Then
-                If TOTRIGHEIVA1.ToString.LastIndexOf(",") = TOTRIGHEIVA1.ToString.Length - 2 Then
-                    VirgolaOK = 10
-                    VirgolaPV = "0"
-                ElseIf TEMP1.LastIndexOf(",") = TEMP1.Length - 1 Then
-                    VirgolaOK = 20
-                    VirgolaPV = "00"
-                Else
-                    VirgolaPV = ""
-
-                End If
-            Else
-                VirgolaOK = 0
-                VirgolaPV = ",00"
-            End If
-
-            e.Graphics.DrawString(TOTRIGHEIVA1 & VirgolaPV, FontMedio, Brushes.Black, 250 - Int(TEMP1.ToString.Length) * 5 + VirgolaOK, 807)
-
-            Dim TOTAIVA
-            ' This is the sum of the net amounts of the four bands.
-            TOTAIVA = TOTALEIVA1 + TOTALEIVA2 + TOTALEIVA3 + TOTALEIVA4
-            TEMP2 = TOTAIVA.ToString.Substring(0, TOTAIVA.ToString.IndexOf(",") + 2)
-            If UBound(Split(TOTAIVA, ",", -1, CompareMethod.Binary), 1) = 1 Then
-                If TOTAIVA.ToString.LastIndexOf(",") = TOTAIVA.ToString.Length - 2 Then
-                    VirgolaOK = 10
-                    VirgolaPV = "0"
-                ElseIf TEMP2.LastIndexOf(",") = TEMP2.Length - 1 Then
-                    VirgolaOK = 20
-                    VirgolaPV = "00"
-                Else
-                    VirgolaPV = ""
-
-                End If
-            Else
-                VirgolaOK = 0
-                VirgolaPV = ",00"
-            End If
-
-            e.Graphics.DrawString(TOTAIVA & VirgolaPV, FontMedio, Brushes.Black, 90 - Int(TEMP2.ToString.Length) * 5 + VirgolaOK, 807)
-            'calcolo Totale documento
-            Dim TOTALEFINALE As Double
-            ' Multiplying by 1 turns the text into a number in the current culture. An empty box
-            ' counts as 0; a non-numeric box raises an error and jumps to L0. For example, net
-            ' 200, Cells(7) total 50 and charges 2, 0 and 5 give 157.
-            TOTALEFINALE = TOTAIVA - TOTRIGHEIVA1 + If(TextBox15.Text = "", 0, TextBox15.Text * 1) + If(TextBox16.Text = "", 0, TextBox16.Text * 1) + If(TextBox17.Text = "", 0, TextBox17.Text * 1) 'spese varie, bolli e spedizioni
-            TEMPFINALE = TOTALEFINALE.ToString.Substring(0, TOTALEFINALE.ToString.IndexOf(",") + 2)
-            If UBound(Split(TOTALEFINALE, ",", -1, CompareMethod.Binary), 1) = 1 Then
-                If TOTALEFINALE.ToString.LastIndexOf(",") = TOTALEFINALE.ToString.Length - 2 Then
-                    VirgolaOK = 10
-                    VirgolaPV = "0"
-                ElseIf TEMPFINALE.LastIndexOf(",") = TEMPFINALE.Length - 1 Then
-                    VirgolaOK = 20
-                    VirgolaPV = "00"
-                Else
-                    VirgolaPV = ""
-
-                End If
-            Else
-                VirgolaOK = 0
-                VirgolaPV = ",00"
-            End If
-
-            e.Graphics.DrawString(TOTALEFINALE & VirgolaPV, FontMedio, Brushes.Black, 700 - Int(TOTALEFINALE.ToString.Length) * 5 + VirgolaOK, 807)
-
-            Dim TOTIVA As Double
-            ' This is the VAT total. IVA1 is always 0 here.
-            TOTIVA = IVA1 + IVA2 + IVA3 + IVA4
-            TEMP3 = TOTIVA.ToString.Substring(0, TOTIVA.ToString.IndexOf(",") + 2)
-            If UBound(Split(TOTIVA, ",", -1, CompareMethod.Binary), 1) = 1 Then
-                If TOTIVA.ToString.LastIndexOf(",") = TOTIVA.ToString.Length - 2 Then
-                    VirgolaOK = 10
-                    VirgolaPV = "0"
-                ElseIf TEMP3.LastIndexOf(",") = TEMP3.Length - 1 Then
-                    VirgolaOK = 20
-                    VirgolaPV = "00"
-                Else
-                    VirgolaPV = ""
-
-                End If
-            Else
-                VirgolaOK = 0
-                VirgolaPV = ",00"
-            End If
-
-            e.Graphics.DrawString(TOTIVA & VirgolaPV, FontMedio, Brushes.Black, 595 - Int(TEMP3.ToString.Length) * 5 + VirgolaOK, 840)
-            'STAMPA TOTALEFINALE
-            Dim TOTFINITO
-            TOTFINITO = TOTALEFINALE + TOTIVA
-            TOTFINITO = DataGridView3.Item(1, 0).Value
-
-            ' TOTFINITO now holds column 1, row 0 of DataGridView3, and that is the value printed
-            ' as the final total.
-            If UBound(Split(TOTFINITO, ",", -1, CompareMethod.Binary), 1) = 1 Then
-                VirgolaOK = 20
-                VirgolaPV = ""
-            Else
-                VirgolaOK = 0
-                VirgolaPV = ",00"
-            End If
-
-            e.Graphics.DrawString(TOTFINITO & VirgolaPV, FontMedio, Brushes.Black, 700 - Int(TOTFINITO.ToString.Length) * 5 + VirgolaOK, 840)
-
-            If UBound(Split(TextBox15.Text, ",", -1, CompareMethod.Binary), 1) = 1 Then
-                If TextBox15.Text.LastIndexOf(",") = TextBox15.Text.Length - 2 Then
-                    VirgolaOK = 10
-                    VirgolaPV = "0"
-                ElseIf TextBox15.Text.LastIndexOf(",") = TextBox15.Text.Length - 1 Then
-                    VirgolaOK = 20
-                    VirgolaPV = "00"
-                Else
-                    VirgolaPV = ""
-
-                End If
-            Else
-                VirgolaOK = 0
-                VirgolaPV = ",00"
-            End If
-
-            ' The extra charges print as typed, with padding added but no right alignment.
-            e.Graphics.DrawString(TextBox15.Text & VirgolaPV, FontMedio, Brushes.Black, 100, 840)
-
-            If UBound(Split(TextBox16.Text, ",", -1, CompareMethod.Binary), 1) = 1 Then
-                If TextBox16.Text.LastIndexOf(",") = TextBox16.Text.Length - 2 Then
-                    VirgolaOK = 10
-                    VirgolaPV = "0"
-                ElseIf TextBox16.Text.LastIndexOf(",") = TextBox16.Text.Length - 1 Then
-                    VirgolaOK = 20
-                    VirgolaPV = "00"
-                Else
-                    VirgolaPV = ""
-
-                End If
-            Else
-                VirgolaOK = 0
-                VirgolaPV = ",00"
-            End If
-
-            e.Graphics.DrawString(TextBox16.Text & VirgolaPV, FontMedio, Brushes.Black, 250, 840)
-
-            If UBound(Split(TextBox17.Text, ",", -1, CompareMethod.Binary), 1) = 1 Then
-                If TextBox17.Text.LastIndexOf(",") = TextBox17.Text.Length - 2 Then
-                    VirgolaOK = 10
-                    VirgolaPV = "0"
-                ElseIf TextBox17.Text.LastIndexOf(",") = TextBox17.Text.Length - 1 Then
-                    VirgolaOK = 20
-                    VirgolaPV = "00"
-                Else
-                    VirgolaPV = ""
-
-                End If
-            Else
-                VirgolaOK = 0
-                VirgolaPV = ",00"
-            End If
-
-            e.Graphics.DrawString(TextBox17.Text & VirgolaPV, FontMedio, Brushes.Black, 430, 840)
-            'COntrollo per la stampa dell'ultima pagina
-            e.HasMorePages = False
-            'azzero per prossimi giri
-            'CALCOLO NUMERO PAGINE
-            STARTC = 0
-            ENDC = 0
-            NumPagParziale = 1
-
-            'PUNTO ALTEZZA PRIMA RIGA PER QUADRATURA RIGHE FATTURA
-            NumeroRighe = 0
-
-            ' This counts the lines for the next print from scratch, at one line per 35 characters
-            ' of description (or part of them), plus one.
-            For t = 0 To DataGridView1.Rows.Count - 1 'PER OGNI RIGA DA STAMPARE
-                NumeroRighe = NumeroRighe + ((DataGridView1.Rows(t).Cells(3).Value.ToString.Length - 1) \ 35 + 1)
 
             Next
-            ' Taking away 0.01 keeps an exact multiple from adding an empty page. With 20 lines
-            ' per page, 40 lines give Int(2.99) = 2 pages and 41 lines give Int(3.04) = 3.
-            NumPagine = Int(1 + (NumeroRighe / RigheAssegnatePerPagina - 0.01))
+
+            ' This replaces the running total from the loop, so only rows whose cell 6 matched one
+            ' of the four rates count here.
+            totalespto = imporspedsenzaiva + totimpnonsogg + totimponib + rites22perc
+
+            varimponoiva = totalespto.ToString.Substring(0, totalespto.ToString.IndexOf(",") + 2)
+            If UBound(Split(totalespto, ",")) = 1 Then
+                If totalespto.ToString.LastIndexOf(",") = totalespto.ToString.Length - 2 Then
+                    Span = 10
+                    Varesp = "0"
+                ElseIf varimponoiva.LastIndexOf(",") = varimponoiva.Length - 1 Then
+                    Span = 20
+                    Varesp = "00"
+                Else
+                    Varesp = ""
+                End If
+            Else
+                Span = 0
+                Varesp = ",00"
+            End If
+
+            e.Graphics.DrawString(totalespto & Varesp, c2font, Brushes.Black, 250 - Int(varimponoiva.ToString.Length) * 5 + Span, 807)
+
+            ' Sum of the cell 5 totals of the four rate groups.
+            gTotaleImponibile = sispediva + impranoreiva + scadiva + rites10perc
+            Attesaimponib = gTotaleImponibile.ToString.Substring(0, gTotaleImponibile.ToString.IndexOf(",") + 2)
+            If UBound(Split(gTotaleImponibile, ",")) = 1 Then
+                If gTotaleImponibile.ToString.LastIndexOf(",") = gTotaleImponibile.ToString.Length - 2 Then
+                    Span = 10
+                    Varesp = "0"
+                ElseIf Attesaimponib.LastIndexOf(",") = Attesaimponib.Length - 1 Then
+                    Span = 20
+                    Varesp = "00"
+                Else
+                    Varesp = ""
+                End If
+            Else
+                Span = 0
+                Varesp = ",00"
+            End If
+            e.Graphics.DrawString(gTotaleImponibile & Varesp, c2font, Brushes.Black, 90 - Int(Attesaimponib.ToString.Length) * 5 + Span, 807)
 
 
+            ' Multiplying by 1 turns the text boxes into numbers. An empty box counts as 0; a
+            ' non-numeric box raises an error and sends control to L0, so nothing below is printed.
+            ritesentige = gTotaleImponibile - totalespto + If(TextBox15.Text = "", 0, TextBox15.Text * 1) + If(TextBox16.Text = "", 0, TextBox16.Text * 1) + If(TextBox17.Text = "", 0, TextBox17.Text * 1)
+
+            varimpsospeso = ritesentige.ToString.Substring(0, ritesentige.ToString.IndexOf(",") + 2)
+            If UBound(Split(ritesentige, ",")) = 1 Then
+                If ritesentige.ToString.LastIndexOf(",") = ritesentige.ToString.Length - 2 Then
+                    Span = 10
+                    Varesp = "0"
+                ElseIf varimpsospeso.LastIndexOf(",") = varimpsospeso.Length - 1 Then
+                    Span = 20
+                    Varesp = "00"
+                Else
+                    Varesp = ""
+                End If
+            Else
+                Span = 0
+                Varesp = ",00"
+            End If
+            e.Graphics.DrawString(ritesentige & Varesp, c2font, Brushes.Black, 700 - Int(ritesentige.ToString.Length) * 5 + Span, 807)
+
+            ' Sum of the four per-rate tax amounts.
+            variva = attnonsoptr + totiva + iscad + ritesaliq
+
+            TotaleFattura = variva.ToString.Substring(0, variva.ToString.IndexOf(",") + 2)
+            If UBound(Split(variva, ",")) = 1 Then
+                If variva.ToString.LastIndexOf(",") = variva.ToString.Length - 2 Then
+                    Span = 10
+                    Varesp = "0"
+                ElseIf TotaleFattura.LastIndexOf(",") = TotaleFattura.Length - 1 Then
+                    Span = 20
+                    Varesp = "00"
+                Else
+                    Varesp = ""
+                End If
+            Else
+                Span = 0
+                Varesp = ",00"
+            End If
+
+            e.Graphics.DrawString(variva & Varesp, c2font, Brushes.Black, 595 - Int(TotaleFattura.ToString.Length) * 5 + Span, 840)
+
+            total = ritesentige + variva
+            ' The printed grand total is always the value in DataGridView3 at column 1, row 0. The
+            ' sum from the line above is overwritten.
+            total = DataGridView3.Item(1, 0).Value
+
+            If UBound(Split(total, ",")) = 1 Then
+                Span = 20
+                Varesp = ""
+            Else
+                Span = 0
+                Varesp = ",00"
+            End If
+            e.Graphics.DrawString(total & Varesp, c2font, Brushes.Black, 700 - Int(total.ToString.Length) * 5 + Span, 840)
+
+            ' The three amounts typed in TextBox15 to 17 are drawn at fixed x positions, so Span
+            ' has no effect here.
+            If UBound(Split(TextBox15.Text, ",")) = 1 Then
+                If TextBox15.Text.LastIndexOf(",") = TextBox15.Text.Length - 2 Then
+                    Span = 10
+                    Varesp = "0"
+                ElseIf TextBox15.Text.LastIndexOf(",") = TextBox15.Text.Length - 1 Then
+                    Span = 20
+                    Varesp = "00"
+                Else
+                    Varesp = ""
+                End If
+            Else
+                Span = 0
+                Varesp = ",00"
+            End If
+            e.Graphics.DrawString(TextBox15.Text + Varesp, c2font, Brushes.Black, 100, 840)
+
+            If UBound(Split(TextBox16.Text, ",")) = 1 Then
+                If TextBox16.Text.LastIndexOf(",") = TextBox16.Text.Length - 2 Then
+                    Span = 10
+                    Varesp = "0"
+                ElseIf TextBox16.Text.LastIndexOf(",") = TextBox16.Text.Length - 1 Then
+                    Span = 20
+                    Varesp = "00"
+                Else
+                    Varesp = ""
+                End If
+            Else
+                Span = 0
+                Varesp = ",00"
+            End If
+            e.Graphics.DrawString(TextBox16.Text + Varesp, c2font, Brushes.Black, 250, 840)
+
+            If UBound(Split(TextBox17.Text, ",")) = 1 Then
+                If TextBox17.Text.LastIndexOf(",") = TextBox17.Text.Length - 2 Then
+                    Span = 10
+                    Varesp = "0"
+                ElseIf TextBox17.Text.LastIndexOf(",") = TextBox17.Text.Length - 1 Then
+                    Span = 20
+                    Varesp = "00"
+                Else
+                    Varesp = ""
+                End If
+            Else
+                Span = 0
+                Varesp = ",00"
+            End If
+            e.Graphics.DrawString(TextBox17.Text + Varesp, c2font, Brushes.Black, 430, 840)
+
+
+            e.HasMorePages = False
+
+            '' Fine stampa
+
+            ''''Inizializzo le variabili di stampa
+            STARTC = 0
+            ' Resetting the paging state here lets the next print start again from row 0 and page
+            ' 1.
+            ENDC = 0
+            NumPagParziale = 1
+            NumeroRighe = DataGridView1.Rows.Count
+            ' Pages hold 20 rows, and subtracting 0.01 keeps an exact multiple from adding an
+            ' empty page. 20 rows give Int(1.99) = 1 and 21 rows give Int(2.04) = 2.
+            NumPagine = Int(1 + (DataGridView1.Rows.Count / 20 - 0.01))
             RIGHEfatte = 0
-
         Else
-
-            ' The counter is moved on here, so the next call lays out the next page.
+            '''''Se le righe da stampare sono maggiori delle 20 disponibili in un solo foglio, 
+            ''''' esco dalla stampa vado a capo e richiamo il comando print
             e.HasMorePages = True
-
+            ' With HasMorePages set, the PrintDocument raises PrintPage again, and the next call
+            ' draws the following 20 rows.
             NumPagParziale = NumPagParziale + 1
-
         End If
 
-
-        '*******************************************
-        '*** CHIUSURA CONNESSIONE
-        '*******************************************
         If objConnection.State = ConnectionState.Open Then
             objConnection.Close()
         End If
-
 L0:
-        ' This point is reached both normally and after an error. The message and log entry appear
-        ' only when an error was raised.
         If Err.Number <> 0 Then
-            If rdr IsNot Nothing AndAlso Not rdr.IsClosed Then rdr.Close()
+            Dim msg As String
+            msg = "Unexpected error" + Err.Number.ToString + " in Form " + Me.Name.ToString + vbCrLf + "Contattare il Fornitore del Software per segnalare l'errore."
+            Dim sStackTrace As String = Application.StartupPath & "\Error.log"
+            MsgBox(msg)
+            File.AppendAllText(sStackTrace, DateTime.Now.Day.ToString + "/" + DateTime.Now.Month.ToString + "/" + DateTime.Now.Year.ToString + " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " + Me.Name.ToString + " - Descrizione Tecnica: " + Err.Description + vbCrLf)
+            If BEPRO_logo IsNot Nothing Then BEPRO_logo.Close()
             If objConnection.State = ConnectionState.Open Then objConnection.Close()
             STARTC = 0 : ENDC = 0 : NumPagParziale = 1 : RIGHEfatte = 0
-            MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbNewLine & "Contattare il Fornitore del Software per segnalare l'errore.")
-            ' Each entry is appended to Error.log in the program folder, with the date and time
-            ' not zero-padded.
-            File.AppendAllText(Application.StartupPath & "\Error.log", Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbNewLine)
+        Else
         End If
-        FontSottile.Dispose() : FontMedio.Dispose() : FontGrandeGrassetto.Dispose() : FontSottileGrassetto.Dispose() : italic16.Dispose() : FontGrande.Dispose()
+        c1font.Dispose() : c2font.Dispose() : c3font.Dispose() : c4font.Dispose() : c5font.Dispose() : c6font.Dispose()
+
 
     End Sub
-
 End Class

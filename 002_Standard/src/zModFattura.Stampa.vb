@@ -1,673 +1,773 @@
-Imports System.Data.SqlClient, MySql.Data.MySqlClient
-
-
+Imports System.Drawing.Printing
+Imports MySql.Data.MySqlClient
 Partial Public Class zModFattura
-    Inherits System.Windows.Forms.Form
+    Inherits Form
 
-#Region "Print"
-
-    Private Sub PrintDocument1_PrintPage(ByVal sender As System.Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument1.PrintPage
-        ' Until the handler is armed below, any failure opening the connection, creating the fonts
-        ' or drawing the background is skipped and the page still prints.
+    ''' <summary>
+    ''' Runs once per printed page. Paging is kept in the form fields STARTC, ENDC, NumPagParziale,
+    ''' NumPagine, NumeroRighe and RIGHEfatte, and the last page resets them for the next job.
+    ''' </summary>
+    Private Sub PrintDocument2_PrintPage(sender As Object, e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument2.PrintPage
+        ' Errors are skipped until the L0 handler takes over. A missing background image therefore
+        ' leaves the page plain instead of stopping it.
         On Error Resume Next
-        Dim DataFatturaToPrint As Date, x As Integer, y As String, IDFatt As Integer, i As Integer
-
-        Dim Cmd1 As New MySqlCommand
+        Dim DAT As DateTime
+        Dim Spazi As Integer = 0
+        Dim Zeri As String
+        Dim N1 As Integer
+        Dim CF4 As New MySqlCommand
+        Dim FattureSQL As MySqlCommand
+        Dim FattureR As MySqlDataReader
+        'apertura connessione 
         If objConnection.State = ConnectionState.Closed Then objConnection.Open()
-        Cmd1.Connection = objConnection
-        x = 0
-
-        Dim FontSuperSmall As New Font("Arial", 8)
-        Dim FontSmall As New Font("Arial", 10)
-        Dim FontBold As New Font("Arial", 11, FontStyle.Bold)
-        Dim FontNormal As New Font("Arial", 10)
-        Dim FontBig As New Font("Arial", 16, FontStyle.Bold)
-        Dim FontMiniPage As New Font("Arial", 7, FontStyle.Bold)
-        ' The background is drawn first so everything after it lands on top. It is stretched to
-        ' 800 x 1200 whatever its own size.
+        CF4.Connection = objConnection
+        'Inizio la stampa
+        Dim NomeFont As Font = New Font("Arial", 8)
+        Dim font5 As Font = New Font("Arial", 10)
+        Dim font6 As Font = New Font("Arial", 11, FontStyle.Bold)
+        Dim fontTabella As Font = New Font("Arial", 10)
+        Dim fontPict As Font = New Font("Arial", 16, FontStyle.Bold)
+        Dim fontDati As Font = New Font("Arial", 7, FontStyle.Bold)
+        ' Drawn first so that all text lies on top. The 800×1200 size covers every coordinate used
+        ' below.
         e.Graphics.DrawImage(ArcImg.PictureBox1.Image, 0, 0, 800, 1200)
 
-        ' From here any error jumps to the label at the end. There the message box and the
-        ' Error.log entry are written. HasMorePages is never set on that path, so it stays false
-        ' and the print job ends.
-        On Error GoTo ERR_PrintDocument1_PrintPage
+        ' ##################################################################################################
+        ' ##################################################################################################
+        '
+        ' INTESTAZIONE DELLA FATTURA
+        '
+        ' ##################################################################################################
+        ' ##################################################################################################
+        On Error GoTo L0
 
-        Dim Stringa As String
-        ' The invoice is found by number, year and numbering series. Only the first matching ID is
-        ' read. If there is none, DrID(0) raises and the handler runs.
-        Stringa = "SELECT ID FROM Fatture WHERE (Numero=@Numero AND Anno=@Anno AND Numerazione =@Numerazione)"
-        Dim CmdIDF As New MySqlCommand(Stringa, objConnection)
-        CmdIDF.Parameters.AddWithValue("@Numero", ComboBox7.Text)
-        CmdIDF.Parameters.AddWithValue("@Anno", ComboBox1.Text)
-        CmdIDF.Parameters.AddWithValue("@Numerazione", ComboBox10.Text)
-        Dim DrID As MySqlDataReader = CmdIDF.ExecuteReader
-        DrID.Read()
-        IDFatt = CInt(DrID(0))
-        DrID.Close()
+        Dim riga As String
+        Dim Stampa As String = "SELECT ID FROM Fatture WHERE (Numero=@Numero AND Anno=@Anno AND Numerazione =@Numerazione)"
+        FattureSQL = New MySqlCommand(Stampa, objConnection)
+        FattureSQL.Parameters.AddWithValue("@Numero", ComboBox7.Text)
+        FattureSQL.Parameters.AddWithValue("@Anno", ComboBox1.Text)
+        FattureSQL.Parameters.AddWithValue("@Numerazione", ComboBox10.Text)
+        FattureR = FattureSQL.ExecuteReader
+        ' Read returns False when no invoice matches number, year and series. Reading column 0
+        ' then raises an error, and the rest of the page is skipped through L0.
+        FattureR.Read()
+        N1 = FattureR(0)
+        FattureR.Close()
+        ' N1 is an Integer taken from the previous query, so only a number is concatenated into
+        ' this SQL.
+        Stampa = "Select * FROM IntestazioneFattura Where Fattura=" & N1
+        Dim Comando As MySqlCommand = New MySqlCommand(Stampa, objConnection)
+        Dim Leggi As MySqlDataReader = Comando.ExecuteReader
 
-        ' IDFatt is an Integer, so only a number can end up in this text.
-        Stringa = "Select * FROM IntestazioneFattura Where Fattura=" & IDFatt
-        Dim Comando As New MySqlCommand(Stringa, objConnection)
-        Dim Dr As MySqlDataReader = Comando.ExecuteReader
-        Dr.Read()
-        Dim Linea As String
-        ' Columns are read by position: 10 is the logo path and 1 to 9 are the printed header
-        ' fields. Changing the column order of IntestazioneFattura moves what prints here.
-        Dim pathIMG As String = CStr(Dr(10))
-        ' With a logo on disk, the letterhead prints in small type beneath it. Otherwise the same
-        ' lines print in bold at the top left.
-        If System.IO.File.Exists(pathIMG) Then
-            Dim ImgLogo As Image = Image.FromFile(pathIMG)
-            e.Graphics.DrawImage(ImgLogo, 40, 10, 200, 100)
-            ImgLogo.Dispose()
+        Leggi.Read()
+        ' Columns from SELECT * are read by position 1–10, so the table's column order must stay
+        ' fixed. Column 10 is the logo file path.
+        Dim Logo As String = Leggi(10)
 
-            Linea = Dr(1).ToString
-            e.Graphics.DrawString(Linea, FontMiniPage, Brushes.Black, 40, 111)
-            Linea = Dr(2).ToString & "   N° " & Dr(3).ToString
-            e.Graphics.DrawString(Linea, FontMiniPage, Brushes.Black, 40, 121)
-            Linea = "CAP " & Dr(4).ToString & " - " & Dr(5).ToString & " - " & Dr(6).ToString
-            e.Graphics.DrawString(Linea, FontMiniPage, Brushes.Black, 40, 131)
-            ' Both codes print when both are filled. If CF is blank only Piva prints, even when
-            ' Piva is blank too. Otherwise only CF prints.
-            If Dr(7).ToString.ToString.TrimEnd(" "c) <> "" And Dr(8).ToString.ToString.TrimEnd(" "c) <> "" Then
-                Linea = "Piva " & Dr(7).ToString & " - CF " & Dr(8).ToString
+
+        ' With a logo, the header text goes below it in 7pt at 10-unit steps from y 111. Without
+        ' one, it starts at y 20 in 11pt bold at 25-unit steps.
+        If System.IO.File.Exists(Logo) Then
+            'Se esiste il file
+            Dim LogoImg As Image = Image.FromFile(Logo)
+            e.Graphics.DrawImage(LogoImg, 40, 10, 200, 100)
+            LogoImg.Dispose()
+            riga = Leggi(1).ToString
+            e.Graphics.DrawString(riga, fontDati, Brushes.Black, 40, 111)
+            riga = Leggi(2).ToString & "   N° " & Leggi(3).ToString
+            e.Graphics.DrawString(riga, fontDati, Brushes.Black, 40, 121)
+            riga = "CAP " & Leggi(4).ToString & " - " & Leggi(5).ToString & " - " & Leggi(6).ToString
+            e.Graphics.DrawString(riga, fontDati, Brushes.Black, 40, 131)
+
+            ' If both codes are present, both print. An empty CF prints only "Piva", even when
+            ' that value is empty too. Otherwise only "CF" prints.
+            If Leggi(7).ToString <> "" And Leggi(8).ToString <> "" Then
+
+                riga = "Piva " & Leggi(7).ToString & " - CF " & Leggi(8).ToString
+
+            ElseIf Leggi(8).ToString = "" Then
+
+                riga = "Piva " & Leggi(7).ToString
+
             Else
-                If Dr(8).ToString.ToString.TrimEnd(" "c) = "" Then
-                    Linea = "Piva " & Dr(7).ToString
-                Else
-                    Linea = "CF " & Dr(8).ToString
-                End If
+
+                riga = "CF " & Leggi(8).ToString
+
             End If
-            e.Graphics.DrawString(Linea, FontMiniPage, Brushes.Black, 40, 141)
-            If Dr(9).ToString <> "" Then
-                Linea = "Reg. Sanità N° " & Dr(9).ToString
-                e.Graphics.DrawString(Linea, FontMiniPage, Brushes.Black, 40, 151)
+            e.Graphics.DrawString(riga, fontDati, Brushes.Black, 40, 141)
+            If Leggi(9).ToString <> "" Then
+                riga = "Reg. Sanità N° " & Leggi(9).ToString
+                e.Graphics.DrawString(riga, fontDati, Brushes.Black, 40, 151)
             End If
         Else
-            Linea = Dr(1).ToString
-            e.Graphics.DrawString(Linea, FontBold, Brushes.Black, 40, 20)
-            Linea = Dr(2).ToString & "   N° " & Dr(3).ToString
-            e.Graphics.DrawString(Linea, FontBold, Brushes.Black, 40, 45)
-            Linea = "CAP " & Dr(4).ToString & " - " & Dr(5).ToString & " - " & Dr(6).ToString
-            e.Graphics.DrawString(Linea, FontBold, Brushes.Black, 40, 70)
-            If Dr(7).ToString.ToString.TrimEnd(" "c) <> "" And Dr(8).ToString.ToString.TrimEnd(" "c) <> "" Then
-                Linea = "Piva " & Dr(7).ToString & " - CF " & Dr(8).ToString
+
+            'Se non esiste il file
+
+
+            riga = Leggi(1).ToString
+            e.Graphics.DrawString(riga, font6, Brushes.Black, 40, 20)
+            riga = Leggi(2).ToString & "   N° " & Leggi(3).ToString
+            e.Graphics.DrawString(riga, font6, Brushes.Black, 40, 45)
+            riga = "CAP " & Leggi(4).ToString & " - " & Leggi(5).ToString & " - " & Leggi(6).ToString
+            e.Graphics.DrawString(riga, font6, Brushes.Black, 40, 70)
+
+            If Leggi(7).ToString <> "" And Leggi(8).ToString <> "" Then
+
+                riga = "Piva " & Leggi(7).ToString & " - CF " & Leggi(8).ToString
+
+            ElseIf Leggi(8).ToString = "" Then
+
+                riga = "Piva " & Leggi(7).ToString
+
             Else
-                If Dr(8).ToString.ToString.TrimEnd(" "c) = "" Then
-                    Linea = "Piva " & Dr(7).ToString
-                Else
-                    Linea = "CF " & Dr(8).ToString
-                End If
-            End If
-            e.Graphics.DrawString(Linea, FontBold, Brushes.Black, 40, 95)
-            If Dr(9).ToString <> "" Then
-                Linea = "Reg. Sanità N° " & Dr(9).ToString
-                e.Graphics.DrawString(Linea, FontBold, Brushes.Black, 40, 120)
-            End If
-        End If
-        Dr.Close()
 
-        Linea = Me.TextBox20.Text & " " & Me.TextBox19.Text & " " & Me.TextBox21.Text
-        e.Graphics.DrawString(Linea, FontSmall, Brushes.Black, 450, 40)
-        If Me.CheckBox3.Checked = True Then
-            Linea = "Via " & TextBox4.Text & " N° " & TextBox5.Text
+                riga = "CF " & Leggi(8).ToString
+
+            End If
+            e.Graphics.DrawString(riga, font6, Brushes.Black, 40, 95)
+            If Leggi(9).ToString <> "" Then
+                riga = "Reg. Sanità N° " & Leggi(9).ToString
+                e.Graphics.DrawString(riga, font6, Brushes.Black, 40, 120)
+            End If
+
+        End If
+
+        Leggi.Close()
+        ' Informazioni sul destinatario della fattura
+        riga = TextBox20.Text & " " & TextBox19.Text & " " & TextBox21.Text
+        e.Graphics.DrawString(riga, font5, Brushes.Black, 450, 40)
+        If CheckBox3.Checked Then
+            riga = "Via " & TextBox4.Text & " N° " & TextBox5.Text
         Else
-            Linea = TextBox4.Text & " N° " & TextBox5.Text
+            riga = TextBox4.Text & " N° " & TextBox5.Text
         End If
-        e.Graphics.DrawString(Linea, FontSmall, Brushes.Black, 450, 60)
-        Linea = Me.TextBox7.Text & " - " & Me.TextBox3.Text & " (" & Me.TextBox22.Text & ")"
-        e.Graphics.DrawString(Linea, FontSmall, Brushes.Black, 450, 80)
-        Linea = Me.TextBox8.Text
-        e.Graphics.DrawString(Linea, FontSmall, Brushes.Black, 505, 175)
-        Linea = Me.TextBox9.Text
-        e.Graphics.DrawString(Linea, FontSuperSmall, Brushes.Black, 640, 175)
-        ' The date is built as day/month/year text. CDate parses it with the current culture's
-        ' date order.
-        DataFatturaToPrint = CDate(GIORNO & "/" & ComboBox9.Text & "/" & ComboBox1.Text)
+        e.Graphics.DrawString(riga, font5, Brushes.Black, 450, 60)
 
-        Linea = "Fattura"
-        e.Graphics.DrawString(Linea, FontSmall, Brushes.Black, 40, 175)
-        ' Before 2013 the number prints without the year. From 2013 the year is included and the
-        ' text is right-aligned at 210. For example, "12/2014" has 7 characters, so it starts at x
-        ' = 175.
+        riga = TextBox7.Text & " - " & TextBox3.Text & " (" & TextBox22.Text & ")"
+        e.Graphics.DrawString(riga, font5, Brushes.Black, 450, 80)
+        riga = TextBox8.Text
+        e.Graphics.DrawString(riga, font5, Brushes.Black, 505, 175)
+        riga = TextBox9.Text
+
+        e.Graphics.DrawString(riga, NomeFont, Brushes.Black, 640, 175)
+
+        ' stampa del numero e della data della fattura
+        DAT = GIORNO & "/" & ComboBox9.Text & "/" & ComboBox1.Text
+        'stampa del tipo di documento
+        riga = "Fattura"
+        e.Graphics.DrawString(riga, font5, Brushes.Black, 40, 175)
+        ' Incolonnamento numero fattura
+
         If Int(ComboBox1.Text) < 2013 Then
-            ' A single space in ComboBox10 means no numbering series, so no suffix is added.
+            ' A single space in ComboBox10 means no numbering series. Before 2013 the number
+            ' prints as number/series, left-aligned at 210.
             If ComboBox10.Text <> " " Then
-                Linea = ComboBox7.Text & "/" & ComboBox10.Text
+                riga = ComboBox7.Text & "/" & ComboBox10.Text
             Else
-                Linea = ComboBox7.Text
+                riga = ComboBox7.Text
             End If
-            e.Graphics.DrawString(Linea, FontSmall, Brushes.Black, 210, 175)
+            e.Graphics.DrawString(riga, font5, Brushes.Black, 210, 175)
+
         Else
             If ComboBox10.Text <> " " Then
-                Linea = ComboBox7.Text & "/" & ComboBox1.Text & "/" & ComboBox10.Text
+                riga = ComboBox7.Text & "/" & ComboBox1.Text & "/" & ComboBox10.Text
             Else
-                Linea = ComboBox7.Text & "/" & ComboBox1.Text
+                riga = ComboBox7.Text & "/" & ComboBox1.Text
             End If
-            e.Graphics.DrawString(Linea, FontSmall, Brushes.Black, 210 - (Linea.Length * 5), 175)
+            ' Right-aligned at x 210 by moving 5 units left per character, so "12/2014" (7
+            ' characters) starts at 175.
+            e.Graphics.DrawString(riga, font5, Brushes.Black, 210 - (riga.Length * 5), 175)
         End If
 
-        Linea = CStr(DataFatturaToPrint)
-        e.Graphics.DrawString(Linea, FontSmall, Brushes.Black, 280, 175)
-        Linea = NumPagParziale & "/" & NumPagine
-        e.Graphics.DrawString(Linea, FontSmall, Brushes.Black, 375, 175)
 
-        Linea = ComboBox4.Text
-        e.Graphics.DrawString(Linea, FontSmall, Brushes.Black, 40, 240)
+        ' incolonnamento data fattura
+        riga = DAT
+        ' Assigning the DateTime to a String uses VB conversion, which drops a midnight time, so
+        ' only the date prints. The date was parsed from day/month/year text under the current
+        ' culture.
+        e.Graphics.DrawString(riga, font5, Brushes.Black, 280, 175)
+        'Incolonnamento stranpa pagina
+        riga = NumPagParziale & "/" & NumPagine
+        e.Graphics.DrawString(riga, font5, Brushes.Black, 375, 175)
 
+        'incolonnamento modalità di pagamento
+        riga = ComboBox4.Text
+        e.Graphics.DrawString(riga, font5, Brushes.Black, 40, 240)
         If TextBox23.Text <> "" Then
-            Linea = "N° sc: " & TextBox23.Text
-            e.Graphics.DrawString(Linea, FontSmall, Brushes.Black, 40, 205)
-        End If
-        ' The "Iva per Cassa" note prints only when CheckBox4 is ticked.
-        If CheckBox4.Checked = True Then
-            Linea = "Iva per Cassa"
-            e.Graphics.DrawString(Linea, FontSmall, Brushes.Black, 265, 205)
-        End If
-        If ComboBox6.Visible = True Then
-            Linea = "Iva Esente per " & ComboBox6.Text & " : " & TextBox13.Text
-            e.Graphics.DrawString(Linea, FontSmall, Brushes.Black, 40, 963)
+            riga = "N° sc: " & TextBox23.Text
+            e.Graphics.DrawString(riga, font5, Brushes.Black, 40, 205)
         End If
 
-        ' The marking label, the image from PictureBox7 and a 50 x 30 border drawn from four lines
-        ' all print only when CheckBox5 is ticked.
-        If CheckBox5.Checked = True Then
-            Linea = "Prodotto con marcatura"
-            e.Graphics.DrawString(Linea, FontSmall, Brushes.Black, 40, 1010)
-            e.Graphics.DrawImage(PictureBox7.Image, 200, 1000, 50, 30)
-            Dim p1 As New Point(200, 1000)
-            Dim p2 As New Point(250, 1000)
-            Dim p3 As New Point(250, 1030)
-            Dim P4 As New Point(200, 1030)
-            e.Graphics.DrawLine(Pens.Black, p1, p2)
-            e.Graphics.DrawLine(Pens.Black, p2, p3)
-            e.Graphics.DrawLine(Pens.Black, p3, P4)
-            e.Graphics.DrawLine(Pens.Black, P4, p1)
+        If CheckBox4.Checked Then
+            riga = "Iva per Cassa"
+            e.Graphics.DrawString(riga, font5, Brushes.Black, 265, 205)
         End If
-        ' STARTC, ENDC, RigaI and RIGHEfatte keep their values between PrintPage calls. Each page
-        ' resumes where the previous one stopped, and the last page runs up to NumeroRighe.
+
+        ' This line and the marking below are drawn on every page, not only the last.
+        If ComboBox6.Visible = True Then
+            riga = "Iva Esente per " & ComboBox6.Text & " : " & TextBox13.Text
+            e.Graphics.DrawString(riga, font5, Brushes.Black, 40, 963)
+        End If
+        If CheckBox5.Checked = True Then 'Plastica
+            riga = "Prodotto con marcatura"
+            e.Graphics.DrawString(riga, font5, Brushes.Black, 40, 1010)
+
+            ' The four lines frame the 50×30 image placed at (200,1000).
+            e.Graphics.DrawImage(PictureBox7.Image, 200, 1000, 50, 30)
+            Dim startPoint As New Point(200, 1000)
+            Dim EndPoint1 As New Point(250, 1000)
+            Dim EndPoint2 As New Point(250, 1030)
+            Dim EndPoint3 As New Point(200, 1030)
+            e.Graphics.DrawLine(Pens.Black, startPoint, EndPoint1)
+            e.Graphics.DrawLine(Pens.Black, EndPoint1, EndPoint2)
+            e.Graphics.DrawLine(Pens.Black, EndPoint2, EndPoint3)
+            e.Graphics.DrawLine(Pens.Black, EndPoint3, startPoint) 'fine Plastica
+        End If
+
+        Dim TotImpInt As Object
+        Dim FIVarr As Double
+        Dim PercFIVarr As String
+        Dim TotTot20 As Double
+        Dim FIVarr1 As Double
+        Dim PercFIVarr1 As String
+        Dim TotTot10 As Double
+        Dim FIVarr2 As Double
+        Dim PercFIVarr2 As String
+        Dim TotTot4 As Double
+        Dim TotPiva As Double
+        Dim FIVarr3 As Double
+        Dim PercFIVarr3 As String
+        Dim TotFIV3 As Double
+        Dim TotTot0 As Double
+        Dim Tot1 As Double
+        Dim Tot2 As Double
+        Dim TotPiva1 As Double
+        Dim IVATot As String
+        Dim IVAT As String
+
+        ' Sets the row window for this page. Middle pages take the next 20 rows from where the
+        ' previous page stopped, and the last page runs to NumeroRighe. With 45 rows the pages
+        ' hold 0–19, 20–39 and 40–44. ENDC must still hold the previous page's end when this runs,
+        ' so it cannot be reset between pages.
         If NumPagParziale >= NumPagine Then
             STARTC = ENDC
             ENDC = NumeroRighe
+
         Else
+
             STARTC = ENDC
-            ENDC = ENDC + RigheAssegnatePerPagina
+            ENDC = ENDC + 20
         End If
-        ' i counts printed lines, not grid rows; RigaI is the grid row. The y formula subtracts
-        ' the lines of earlier pages. With 20 lines per page, i = 23 on page 2 gives 280 + 575 -
-        ' 500 = 355, the fourth line slot.
-        For i = STARTC To ENDC - 1
+
+        ' Row y restarts at 280 on each page because (page − 1) × 20 rows × 25 units is
+        ' subtracted. Row 23 on page 2 lands at 280 + 575 − 500 = 355. Twenty rows end at y 755,
+        ' above the totals block at 807.
+        For iRIGA = STARTC To ENDC - 1
+            ' RIGHEfatte counts rows already drawn. Once it reaches NumeroRighe no further row is
+            ' printed, even if the window runs past it.
             If RIGHEfatte - 1 < NumeroRighe - 1 Then
 
-                e.Graphics.DrawString(DataGridView1.Rows(RigaI).Cells(2).Value, FontSmall, Brushes.Black, 40, 280 + (i * 25) - ((NumPagParziale - 1) * RigheAssegnatePerPagina * 25))
-                ' A description under 35 characters fits on one line. A longer one is cut into
-                ' 35-character pieces.
-                If DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length < 35 Then
-                    e.Graphics.DrawString(DataGridView1.Rows(RigaI).Cells(3).Value, FontSmall, Brushes.Black, 148, 280 + (i * 25) - ((NumPagParziale - 1) * RigheAssegnatePerPagina * 25))
-                    ' Amounts are text with a comma as decimal separator. A value with no comma
-                    ' gets ",00" appended. Subtracting 5 per character right-aligns the text
-                    ' against the column edge.
-                    If UBound(Split(DataGridView1.Rows(RigaI).Cells(4).Value.ToString, ",")) = 1 Then
-                        x = 20
-                        y = ""
-                    Else
-                        x = 0
-                        y = ",00"
-                    End If
-                    ' A zero amount is left blank rather than printed as 0,00.
-                    If DataGridView1.Rows(RigaI).Cells(4).Value <> "0,00" Then
-                        e.Graphics.DrawString(DataGridView1.Rows(RigaI).Cells(4).Value & y, FontSmall, Brushes.Black, 580 - (Int(DataGridView1.Rows(RigaI).Cells(4).Value.ToString.Length) * 5) + x, 280 + (i * 25) - ((NumPagParziale - 1) * RigheAssegnatePerPagina * 25))
-                    End If
-
-                    If UBound(Split(DataGridView1.Rows(RigaI).Cells(5).Value.ToString, ",")) = 1 Then
-                        x = 20
-                        y = ""
-                    Else
-                        x = 0
-                        y = ",00"
-                    End If
-                    If DataGridView1.Rows(RigaI).Cells(5).Value <> "0,00" Then
-                        e.Graphics.DrawString(DataGridView1.Rows(RigaI).Cells(5).Value & y, FontSmall, Brushes.Black, 700 - (Int(DataGridView1.Rows(RigaI).Cells(5).Value.ToString.Length) * 5) + x, 280 + (i * 25) - ((NumPagParziale - 1) * RigheAssegnatePerPagina * 25))
-                    End If
-                    RIGHEfatte = RIGHEfatte + 1
+                ' Cells 0 and 1 are printed together only when cell 1 is not "0", right-aligned
+                ' against x 460.
+                If DataGridView1.Rows(iRIGA).Cells(1).Value <> "0" Then
+                    e.Graphics.DrawString(DataGridView1.Rows(iRIGA).Cells(0).Value & " " & DataGridView1.Rows(iRIGA).Cells(1).Value, font5, Brushes.Black, 460 - Int(DataGridView1.Rows(iRIGA).Cells(1).Value.ToString.Length) * 5, 280 + iRIGA * 25 - ((NumPagParziale - 1) * 20 * 25))
+                End If
+                e.Graphics.DrawString(DataGridView1.Rows(iRIGA).Cells(2).Value, font5, Brushes.Black, 40, 280 + iRIGA * 25 - ((NumPagParziale - 1) * 20 * 25))
+                e.Graphics.DrawString(DataGridView1.Rows(iRIGA).Cells(3).Value, font5, Brushes.Black, 148, 280 + iRIGA * 25 - ((NumPagParziale - 1) * 20 * 25))
+                ' Every split on "," assumes the current culture writes a comma as decimal
+                ' separator. With a dot, every amount takes the ",00" path. A single comma means
+                ' the cell already has decimals and is printed as is, shifted 20 right. Otherwise
+                ' ",00" is added, so "12" prints as "12,00". x moves left 5 per character to
+                ' right-align near 580.
+                If UBound(Split(DataGridView1.Rows(iRIGA).Cells(4).Value.ToString, ",")) = 1 Then
+                    Spazi = 20
+                    Zeri = ""
                 Else
-                    Dim y3 As Integer, x2 As Integer, Y2 As Integer
-                    ' Lines needed is (length - 1) \ 35 + 1. For 80 characters that is 3 pieces:
-                    ' 35, 35 and 10.
-                    y3 = (DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length - 1) \ 35 + 1
-                    x2 = 0
-                    For Y2 = 0 To y3 - 1
-                        If DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length > (Y2 + 1) * 35 Then
-                            x2 = 35
-                            e.Graphics.DrawString(DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Substring((35 * Y2), x2), FontSmall, Brushes.Black, 148, 280 + (i * 25) - ((NumPagParziale - 1) * RigheAssegnatePerPagina * 25))
-                            ' Advancing the loop counter uses up the page's line slots for the
-                            ' wrapped text. The amounts and quantity below then print on the row's
-                            ' last line.
-                            i = i + 1
-                        Else
-                            x2 = DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length - (Y2 * 35)
-                            e.Graphics.DrawString(DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Substring((35 * Y2), x2), FontSmall, Brushes.Black, 148, 280 + (i * 25) - ((NumPagParziale - 1) * RigheAssegnatePerPagina * 25))
-                        End If
-                    Next
-                    RIGHEfatte = RIGHEfatte + y3
-                    If UBound(Split(DataGridView1.Rows(RigaI).Cells(4).Value.ToString, ",")) = 1 Then
-                        x = 20
-                        y = ""
-                    Else
-                        x = 0
-                        y = ",00"
-                    End If
-                    If DataGridView1.Rows(RigaI).Cells(4).Value <> "0,00" Then
-                        e.Graphics.DrawString(DataGridView1.Rows(RigaI).Cells(4).Value & y, FontSmall, Brushes.Black, 580 - (Int(DataGridView1.Rows(RigaI).Cells(4).Value.ToString.Length) * 5) + x, 280 + (i * 25) - ((NumPagParziale - 1) * RigheAssegnatePerPagina * 25))
-                    End If
-
-                    If UBound(Split(DataGridView1.Rows(RigaI).Cells(5).Value.ToString, ",")) = 1 Then
-                        x = 20
-                        y = ""
-                    Else
-                        x = 0
-                        y = ",00"
-                    End If
-                    If DataGridView1.Rows(RigaI).Cells(5).Value <> "0,00" Then
-                        e.Graphics.DrawString(DataGridView1.Rows(RigaI).Cells(5).Value & y, FontSmall, Brushes.Black, 700 - (Int(DataGridView1.Rows(RigaI).Cells(5).Value.ToString.Length) * 5) + x, 280 + (i * 25) - ((NumPagParziale - 1) * RigheAssegnatePerPagina * 25))
-                    End If
+                    Spazi = 0
+                    Zeri = ",00"
                 End If
-                ' A quantity of "0" leaves the quantity column blank. Otherwise cell 0 is printed
-                ' in front of the quantity.
-                If DataGridView1.Rows(RigaI).Cells(1).Value <> "0" Then
-                    e.Graphics.DrawString(DataGridView1.Rows(RigaI).Cells(0).Value & " " & DataGridView1.Rows(RigaI).Cells(1).Value, FontSmall, Brushes.Black, 460 - (Int(DataGridView1.Rows(RigaI).Cells(1).Value.ToString.Length) * 5), 280 + (i * 25) - ((NumPagParziale - 1) * RigheAssegnatePerPagina * 25))
+                ' A "0,00" amount leaves the column blank.
+                If DataGridView1.Rows(iRIGA).Cells(4).Value <> "0,00" Then e.Graphics.DrawString(DataGridView1.Rows(iRIGA).Cells(4).Value & Zeri, font5, Brushes.Black, 580 - (Int(DataGridView1.Rows(iRIGA).Cells(4).Value.ToString.Length) * 5) + Spazi, 280 + iRIGA * 25 - ((NumPagParziale - 1) * 20 * 25))
+                If UBound(Split(DataGridView1.Rows(iRIGA).Cells(5).Value.ToString, ",")) = 1 Then
+                    Spazi = 20
+                    Zeri = ""
+                Else
+                    Spazi = 0
+                    Zeri = ",00"
                 End If
-
+                If DataGridView1.Rows(iRIGA).Cells(5).Value <> "0,00" Then e.Graphics.DrawString(DataGridView1.Rows(iRIGA).Cells(5).Value & Zeri, font5, Brushes.Black, 700 - (Int(DataGridView1.Rows(iRIGA).Cells(5).Value.ToString.Length) * 5) + Spazi, 280 + iRIGA * 25 - ((NumPagParziale - 1) * 20 * 25))
+                RIGHEfatte = iRIGA + 1
             End If
-            ' RigaI moves on once per loop pass, even when the guard above skipped drawing.
-            RigaI = RigaI + 1
+
         Next
-        ' Only the last page carries the VAT breakdown, the totals and the charges.
+        ' Parte IL RIEPILOGO 
+        ' ######################
         If NumPagParziale >= NumPagine Then
-            Dim TImponibileFIVA1 As Double, TImponibileFIVA2 As Double, TImponibileFIVA3 As Double, TImponibileFIVA4 As Double, TImpostaFIVA1 As Double, TImpostaFIVA2 As Double, TImpostaFIVA3 As Double, TImpostaFIVA4 As Double, IvaFIVA1 As Double, IvaFIVA2 As Double, IvaFIVA3 As Double, IvaFIVA4 As Double, TotaleImposta As Double, TotaleIva As Double, Totale As Double
-            Dim T1 As String, T2 As String, T3 As String, T4 As String, T5 As String, T6 As String, T7 As String, T8 As String, T9 As String, T10 As String, T11 As String, T12 As String, TotaleImponibile As Object, SpesTrasp As Object
-            Dim j As Integer, ii As Integer
-            TImponibileFIVA1 = 0
-            TImponibileFIVA2 = 0
-            TImponibileFIVA3 = 0
-            TImponibileFIVA4 = 0
-            IvaFIVA1 = 0
-            IvaFIVA2 = 0
-            IvaFIVA3 = 0
-            IvaFIVA4 = 0
-            TotaleImposta = 0
-            TImpostaFIVA1 = 0
-            TImpostaFIVA2 = 0
-            TImpostaFIVA3 = 0
-            TImpostaFIVA4 = 0
-            T2 = ""
-            T3 = ""
-            For j = 0 To DataGridView1.RowCount - 1
-                ' Rows are grouped by comparing the rate in cell 6, as text, with FIVA1 to FIVA4.
-                ' Cell 5 adds to the taxable amount and cell 7 to the deducted amount of that
-                ' rate.
-                Select Case DataGridView1.Rows(j).Cells(6).Value.ToString
-                    Case CStr(FIVA1)
-                        TImponibileFIVA1 = TImponibileFIVA1 + DataGridView1.Rows(j).Cells(5).Value
-                        TImpostaFIVA1 = TImpostaFIVA1 + DataGridView1.Rows(j).Cells(7).Value
-                    Case CStr(FIVA2)
-                        TImponibileFIVA2 = TImponibileFIVA2 + DataGridView1.Rows(j).Cells(5).Value
-                        TImpostaFIVA2 = TImpostaFIVA2 + DataGridView1.Rows(j).Cells(7).Value
-                    Case CStr(FIVA3)
-                        TImponibileFIVA3 = TImponibileFIVA3 + DataGridView1.Rows(j).Cells(5).Value
-                        TImpostaFIVA3 = TImpostaFIVA3 + DataGridView1.Rows(j).Cells(7).Value
-                    Case CStr(FIVA4)
-                        TImponibileFIVA4 = TImponibileFIVA4 + DataGridView1.Rows(j).Cells(5).Value
-                        TImpostaFIVA4 = TImpostaFIVA4 + DataGridView1.Rows(j).Cells(7).Value
+            '    TOTALI PAGINA   
+
+            TotTot20 = 0
+            TotTot4 = 0
+            TotPiva = 0
+            FIVarr = 0
+            FIVarr1 = 0
+            FIVarr2 = 0
+            TotTot10 = 0
+            FIVarr3 = 0
+            TotTot0 = 0
+            TotFIV3 = 0
+            Tot1 = 0
+            Tot2 = 0
+            IVAT = ""
+            IVATot = ""
+            TotPiva1 = 0
+            ' Rows are grouped by matching the rate in cell 6 against FIVA1–FIVA4. Cell 5 adds to
+            ' that rate's total, and cell 7 adds to the amount deducted from it before tax. A row
+            ' whose rate matches none of the four goes into none of the four sums.
+            For Colonn = 0 To DataGridView1.RowCount - 1
+                Select Case DataGridView1.Rows(Colonn).Cells(6).Value.ToString
+                    Case FIVA1
+                        TotTot20 = TotTot20 + DataGridView1.Rows(Colonn).Cells(5).Value
+                        TotTot0 = TotTot0 + DataGridView1.Rows(Colonn).Cells(7).Value
+                    Case FIVA2
+                        TotTot10 = TotTot10 + DataGridView1.Rows(Colonn).Cells(5).Value
+                        TotTot4 = TotTot4 + DataGridView1.Rows(Colonn).Cells(7).Value
+                    Case FIVA3
+                        Tot1 = Tot1 + DataGridView1.Rows(Colonn).Cells(5).Value
+                        TotFIV3 = TotFIV3 + DataGridView1.Rows(Colonn).Cells(7).Value
+                    Case FIVA4
+                        Tot2 = Tot2 + DataGridView1.Rows(Colonn).Cells(5).Value
+                        TotPiva1 = TotPiva1 + DataGridView1.Rows(Colonn).Cells(7).Value
                 End Select
-                TotaleImposta = TotaleImposta + DataGridView1.Rows(j).Cells(7).Value
-                ' The breakdown is drawn once, on the last grid row, when every sum is complete.
-                If j = DataGridView1.RowCount - 1 Then
-                    ' Without a comma IndexOf returns -1, so T9 is just the first character and
-                    ' ",00" is appended: 120 prints as 120,00.
-                    T9 = TImponibileFIVA1.ToString.Substring(0, TImponibileFIVA1.ToString.IndexOf(",") + 2)
-                    If UBound(Split(TImponibileFIVA1, ",")) = 1 Then
-                        If TImponibileFIVA1.ToString.LastIndexOf(",") = TImponibileFIVA1.ToString.Length - 2 Then
-                            x = 10
-                            y = "0"
-                        ElseIf T9.LastIndexOf(",") = T9.Length - 1 Then
-                            x = 20
-                            y = "00"
+                TotPiva = TotPiva + DataGridView1.Rows(Colonn).Cells(7).Value
+                ' The per-rate block is drawn once, when the loop reaches the last row of the last
+                ' page. The running sums then cover every row up to that index.
+                If Colonn = ENDC - 1 Then
+
+                    ' Keeps the text up to one digit past the comma and uses its length for right
+                    ' alignment, so "123,456" becomes "123,4". With no comma, IndexOf is −1 and
+                    ' only the first character is kept.
+                    IVAT = TotTot20.ToString.Substring(0, (TotTot20.ToString.IndexOf(",") + 2))
+                    ' Exactly one comma means there is a fractional part. The full text decides
+                    ' the padding, so one "0" is appended only when a single digit follows the
+                    ' comma. With no comma, ",00" is appended instead.
+                    If UBound(Split(TotTot20, ",")) = 1 Then
+                        If TotTot20.ToString.LastIndexOf(",") = TotTot20.ToString.Length - 2 Then
+                            Spazi = 10
+                            Zeri = "0"
                         Else
-                            y = ""
+                            If IVAT.LastIndexOf(",") = IVAT.Length - 1 Then
+                                Spazi = 20
+                                Zeri = "00"
+                            Else
+                                Zeri = ""
+
+
+                            End If
                         End If
                     Else
-                        x = 0
-                        y = ",00"
+                        Spazi = 0
+                        Zeri = ",00"
                     End If
+                    e.Graphics.DrawString(FIVA1 & "% " & ComboBox6.Text, font5, Brushes.Black, 54, 873)
+                    e.Graphics.DrawString(TotTot20 & Zeri, font5, Brushes.Black, 210 - (Int(IVAT.ToString.Length) * 5) + Spazi, 873)
 
-                    ' The first rate line also carries the exemption text from ComboBox6.
-                    e.Graphics.DrawString(FIVA1 & "% " & ComboBox6.Text, FontSmall, Brushes.Black, 54, 873)
-                    e.Graphics.DrawString(TImponibileFIVA1 & y, FontSmall, Brushes.Black, 210 - (Int(T9.ToString.Length) * 5) + x, 873)
-                    x = 0
-                    ' The rate for the first bucket comes from Principale.IVA1.Text. The other
-                    ' buckets use FIVA2 to FIVA4.
-                    IvaFIVA1 = (((TImponibileFIVA1 - TImpostaFIVA1) / 100) * Principale.IVA1.Text)
-                    ' Rounding is to cents, with halves away from zero. For example, (122 - 0) /
-                    ' 100 * 22 = 26.84.
-                    IvaFIVA1 = Math.Round(IvaFIVA1, 2, MidpointRounding.AwayFromZero)
 
-                    T7 = IvaFIVA1.ToString.Substring(0, IvaFIVA1.ToString.IndexOf(",") + 2)
-                    If UBound(Split(IvaFIVA1, ",")) = 1 Then
-                        If IvaFIVA1.ToString.LastIndexOf(",") = IvaFIVA1.ToString.Length - 2 Then
-                            x = 10
-                            y = "0"
-                        ElseIf T7.LastIndexOf(",") = T7.Length - 1 Then
-                            x = 20
-                            y = "00"
+                    Spazi = 0
+
+                    ' Tax per rate is (rate total − deducted) / 100 × rate. For example (200 − 20)
+                    ' / 100 × 22 = 39,6, which prints as 39,60.
+                    FIVarr = (TotTot20 - TotTot0) / 100 * Principale.IVA1.Text
+                    ' AwayFromZero rounds a half cent outward, so 0,125 becomes 0,13 where
+                    ' banker's rounding would give 0,12. Each rate is rounded on its own.
+                    FIVarr = Math.Round(FIVarr, 2, MidpointRounding.AwayFromZero)
+                    PercFIVarr = FIVarr.ToString.Substring(0, (FIVarr.ToString.IndexOf(",") + 2))
+                    If UBound(Split(FIVarr, ",")) = 1 Then
+                        If FIVarr.ToString.LastIndexOf(",") = FIVarr.ToString.Length - 2 Then
+                            Spazi = 10
+                            Zeri = "0"
                         Else
-                            y = ""
+                            If PercFIVarr.LastIndexOf(",") = PercFIVarr.Length - 1 Then
+                                Spazi = 20
+                                Zeri = "00"
+                            Else
+                                Zeri = ""
+
+
+                            End If
                         End If
                     Else
-                        x = 0
-                        y = ",00"
+                        Spazi = 0
+                        Zeri = ",00"
                     End If
+                    e.Graphics.DrawString(FIVarr & Zeri, font5, Brushes.Black, 300 - (Int(FIVarr.ToString.Length) * 5) + Spazi, 873)
 
-                    e.Graphics.DrawString(IvaFIVA1 & y, FontSmall, Brushes.Black, 300 - (Int(IvaFIVA1.ToString.Length) * 5) + x, 873)
 
-                    T10 = TImponibileFIVA2.ToString.Substring(0, TImponibileFIVA2.ToString.IndexOf(",") + 2)
-                    If UBound(Split(TImponibileFIVA2, ",")) = 1 Then
-                        If TImponibileFIVA2.ToString.LastIndexOf(",") = TImponibileFIVA2.ToString.Length - 2 Then
-                            x = 10
-                            y = "0"
-                        ElseIf T10.LastIndexOf(",") = T10.Length - 1 Then
-                            x = 20
-                            y = "00"
+                    Dim BT10 As String = TotTot10.ToString.Substring(0, (TotTot10.ToString.IndexOf(",") + 2))
+                    If UBound(Split(TotTot10, ",")) = 1 Then
+                        If TotTot10.ToString.LastIndexOf(",") = TotTot10.ToString.Length - 2 Then
+                            Spazi = 10
+                            Zeri = "0"
                         Else
-                            y = ""
+                            If BT10.LastIndexOf(",") = BT10.Length - 1 Then
+                                Spazi = 20
+                                Zeri = "00"
+                            Else
+                                Zeri = ""
+
+
+                            End If
                         End If
                     Else
-                        x = 0
-                        y = ",00"
+                        Spazi = 0
+                        Zeri = ",00"
                     End If
+                    e.Graphics.DrawString(FIVA2 & "%", font5, Brushes.Black, 97, 895)
+                    e.Graphics.DrawString(TotTot10 & Zeri, font5, Brushes.Black, 210 - (Int(BT10.ToString.Length) * 5) + Spazi, 895)
 
-                    e.Graphics.DrawString(FIVA2 & "%", FontSmall, Brushes.Black, 97, 895)
-                    e.Graphics.DrawString(TImponibileFIVA2 & y, FontSmall, Brushes.Black, 210 - (Int(T10.ToString.Length) * 5) + x, 895)
-
-
-                    IvaFIVA2 = (((TImponibileFIVA2 - TImpostaFIVA2) / 100) * FIVA2)
-                    IvaFIVA2 = Math.Round(IvaFIVA2, 2, MidpointRounding.AwayFromZero)
-
-                    T8 = IvaFIVA2.ToString.Substring(0, IvaFIVA2.ToString.IndexOf(",") + 2)
-                    If UBound(Split(IvaFIVA2, ",")) = 1 Then
-                        If IvaFIVA2.ToString.LastIndexOf(",") = IvaFIVA2.ToString.Length - 2 Then
-                            x = 10
-                            y = "0"
-                        ElseIf T8.LastIndexOf(",") = T8.Length - 1 Then
-                            x = 20
-                            y = "00"
+                    FIVarr1 = (TotTot10 - TotTot4)
+                    FIVarr1 = FIVarr1 / 100 * FIVA2
+                    FIVarr1 = Math.Round(FIVarr1, 2, MidpointRounding.AwayFromZero)
+                    PercFIVarr1 = FIVarr1.ToString.Substring(0, (FIVarr1.ToString.IndexOf(",") + 2))
+                    If UBound(Split(FIVarr1, ",")) = 1 Then
+                        If FIVarr1.ToString.LastIndexOf(",") = FIVarr1.ToString.Length - 2 Then
+                            Spazi = 10
+                            Zeri = "0"
                         Else
-                            y = ""
+                            If PercFIVarr1.LastIndexOf(",") = PercFIVarr1.Length - 1 Then
+                                Spazi = 20
+                                Zeri = "00"
+                            Else
+                                Zeri = ""
+
+
+                            End If
                         End If
                     Else
-                        x = 0
-                        y = ",00"
+                        Spazi = 0
+                        Zeri = ",00"
                     End If
+                    e.Graphics.DrawString(FIVarr1 & Zeri, font5, Brushes.Black, 300 - (Int(PercFIVarr1.ToString.Length) * 5) + Spazi, 895)
 
-                    e.Graphics.DrawString(IvaFIVA2 & y, FontSmall, Brushes.Black, 300 - (Int(T8.ToString.Length) * 5) + x, 895)
 
-                    T11 = TImponibileFIVA3.ToString.Substring(0, TImponibileFIVA3.ToString.IndexOf(",") + 2)
-                    If UBound(Split(TImponibileFIVA3, ",")) = 1 Then
-                        If TImponibileFIVA3.ToString.LastIndexOf(",") = TImponibileFIVA3.ToString.Length - 2 Then
-                            x = 10
-                            y = "0"
-                        ElseIf T11.LastIndexOf(",") = T11.Length - 1 Then
-                            x = 20
-                            y = "00"
+                    Dim BT2 As String = Tot1.ToString.Substring(0, (Tot1.ToString.IndexOf(",") + 2))
+                    If UBound(Split(Tot1, ",")) = 1 Then
+                        If Tot1.ToString.LastIndexOf(",") = Tot1.ToString.Length - 2 Then
+                            Spazi = 10
+                            Zeri = "0"
                         Else
-                            y = ""
+                            If BT2.LastIndexOf(",") = BT2.Length - 1 Then
+                                Spazi = 20
+                                Zeri = "00"
+                            Else
+                                Zeri = ""
+
+
+                            End If
                         End If
                     Else
-                        x = 0
-                        y = ",00"
+                        Spazi = 0
+                        Zeri = ",00"
                     End If
+                    e.Graphics.DrawString(FIVA3 & "%", font5, Brushes.Black, 90, 917)
+                    e.Graphics.DrawString(Tot1 & Zeri, font5, Brushes.Black, 210 - (Int(BT2.ToString.Length) * 5) + Spazi, 917)
 
-                    e.Graphics.DrawString(FIVA3 & "%", FontSmall, Brushes.Black, 90, 917)
-                    e.Graphics.DrawString(TImponibileFIVA3 & y, FontSmall, Brushes.Black, 210 - (Int(T11.ToString.Length) * 5) + x, 917)
+                    FIVarr2 = (Tot1 - TotFIV3)
+                    FIVarr2 = FIVarr2 / 100 * FIVA3
+                    FIVarr2 = Math.Round(FIVarr2, 2, MidpointRounding.AwayFromZero)
+                    PercFIVarr2 = FIVarr2.ToString.Substring(0, (FIVarr2.ToString.IndexOf(",") + 2))
 
-                    IvaFIVA3 = (((TImponibileFIVA3 - TImpostaFIVA3) / 100) * FIVA3)
-                    IvaFIVA3 = Math.Round(IvaFIVA3, 2, MidpointRounding.AwayFromZero)
-
-                    T4 = IvaFIVA3.ToString.Substring(0, IvaFIVA3.ToString.IndexOf(",") + 2)
-                    If UBound(Split(IvaFIVA3, ",")) = 1 Then
-                        If IvaFIVA3.ToString.LastIndexOf(",") = IvaFIVA3.ToString.Length - 2 Then
-                            x = 10
-                            y = "0"
-                        ElseIf T4.LastIndexOf(",") = T4.Length - 1 Then
-                            x = 20
-                            y = "00"
+                    If UBound(Split(FIVarr2, ",")) = 1 Then
+                        If FIVarr2.ToString.LastIndexOf(",") = FIVarr2.ToString.Length - 2 Then
+                            Spazi = 10
+                            Zeri = "0"
                         Else
-                            y = ""
+                            If PercFIVarr2.LastIndexOf(",") = PercFIVarr2.Length - 1 Then
+                                Spazi = 20
+                                Zeri = "00"
+                            Else
+                                Zeri = ""
+
+
+                            End If
                         End If
                     Else
-                        x = 0
-                        y = ",00"
+                        Spazi = 0
+                        Zeri = ",00"
                     End If
+                    e.Graphics.DrawString(FIVarr2 & Zeri, font5, Brushes.Black, 300 - (Int(PercFIVarr2.ToString.Length) * 5) + Spazi, 917)
 
-                    e.Graphics.DrawString(IvaFIVA3 & y, FontSmall, Brushes.Black, 300 - (Int(T4.ToString.Length) * 5) + x, 917)
-
-                    T12 = TImponibileFIVA4.ToString.Substring(0, TImponibileFIVA4.ToString.IndexOf(",") + 2)
-                    If UBound(Split(T12, ",")) = 1 Then
-                        If TImponibileFIVA4.ToString.LastIndexOf(",") = TImponibileFIVA4.ToString.Length - 2 Then
-                            x = 10
-                            y = "0"
-                        ElseIf T12.LastIndexOf(",") = T12.Length - 1 Then
-                            x = 20
-                            y = "00"
+                    Dim BT22 As String = Tot2.ToString.Substring(0, (Tot2.ToString.IndexOf(",") + 2))
+                    If UBound(Split(BT22, ",")) = 1 Then
+                        If Tot2.ToString.LastIndexOf(",") = Tot2.ToString.Length - 2 Then
+                            Spazi = 10
+                            Zeri = "0"
                         Else
-                            y = ""
+                            If BT22.LastIndexOf(",") = BT22.Length - 1 Then
+                                Spazi = 20
+                                Zeri = "00"
+                            Else
+                                Zeri = ""
+
+
+                            End If
                         End If
                     Else
-                        x = 0
-                        y = ",00"
+                        Spazi = 0
+                        Zeri = ",00"
                     End If
+                    e.Graphics.DrawString(FIVA4 & "%", font5, Brushes.Black, 90, 939)
+                    e.Graphics.DrawString(Tot2 & Zeri, font5, Brushes.Black, 210 - (Int(BT22.ToString.Length) * 5) + Spazi, 939)
 
-                    e.Graphics.DrawString(FIVA4 & "%", FontSmall, Brushes.Black, 90, 939)
-                    e.Graphics.DrawString(TImponibileFIVA4 & y, FontSmall, Brushes.Black, 210 - (Int(T12.ToString.Length) * 5) + x, 939)
-
-
-                    IvaFIVA4 = (((TImponibileFIVA4 - TImpostaFIVA4) / 100) * FIVA4)
-                    IvaFIVA4 = Math.Round(IvaFIVA4, 2, MidpointRounding.AwayFromZero)
-
-                    T5 = IvaFIVA4.ToString.Substring(0, IvaFIVA4.ToString.IndexOf(",") + 2)
-                    If UBound(Split(IvaFIVA4, ",")) = 1 Then
-                        If IvaFIVA4.ToString.LastIndexOf(",") = IvaFIVA4.ToString.Length - 2 Then
-                            x = 10
-                            y = "0"
-                        ElseIf T5.LastIndexOf(",") = T5.Length - 1 Then
-                            x = 20
-                            y = "00"
+                    FIVarr3 = (Tot2 - TotPiva1)
+                    FIVarr3 = FIVarr3 / 100 * FIVA4
+                    FIVarr3 = Math.Round(FIVarr3, 2, MidpointRounding.AwayFromZero)
+                    PercFIVarr3 = FIVarr3.ToString.Substring(0, (FIVarr3.ToString.IndexOf(",") + 2))
+                    If UBound(Split(FIVarr3, ",")) = 1 Then
+                        If FIVarr3.ToString.LastIndexOf(",") = FIVarr3.ToString.Length - 2 Then
+                            Spazi = 10
+                            Zeri = "0"
                         Else
-                            y = ""
+                            If PercFIVarr3.LastIndexOf(",") = PercFIVarr3.Length - 1 Then
+                                Spazi = 20
+                                Zeri = "00"
+                            Else
+                                Zeri = ""
+
+
+                            End If
                         End If
                     Else
-                        x = 0
-                        y = ",00"
+                        Spazi = 0
+                        Zeri = ",00"
                     End If
-
-                    e.Graphics.DrawString(IvaFIVA4 & y, FontSmall, Brushes.Black, 300 - (Int(T5.ToString.Length) * 5) + x, 939)
+                    e.Graphics.DrawString(FIVarr3 & Zeri, font5, Brushes.Black, 300 - (Int(PercFIVarr3.ToString.Length) * 5) + Spazi, 939)
                 End If
+
             Next
-            ' This replaces the running sum kept in the loop. Only rows matching one of the four
-            ' rates count toward it.
-            TotaleImposta = TImpostaFIVA1 + TImpostaFIVA2 + TImpostaFIVA3 + TImpostaFIVA4
-            T1 = TotaleImposta.ToString.Substring(0, TotaleImposta.ToString.IndexOf(",") + 2)
-            If UBound(Split(TotaleImposta, ",")) = 1 Then
-                If TotaleImposta.ToString.LastIndexOf(",") = TotaleImposta.ToString.Length - 2 Then
-                    x = 10
-                    y = "0"
-                ElseIf T1.LastIndexOf(",") = T1.Length - 1 Then
-                    x = 20
-                    y = "00"
+
+            'Imponibile
+            TotPiva = TotTot0 + TotTot4 + TotFIV3 + TotPiva1
+            IVAT = TotPiva.ToString.Substring(0, (TotPiva.ToString.IndexOf(",") + 2))
+            If UBound(Split(TotPiva, ",")) = 1 Then
+                If TotPiva.ToString.LastIndexOf(",") = TotPiva.ToString.Length - 2 Then
+                    Spazi = 10
+                    Zeri = "0"
                 Else
-                    y = ""
+                    If IVAT.LastIndexOf(",") = IVAT.Length - 1 Then
+                        Spazi = 20
+                        Zeri = "00"
+                    Else
+                        Zeri = ""
+
+
+                    End If
+
                 End If
+
+
             Else
-                x = 0
-                y = ",00"
+                Spazi = 0
+                Zeri = ",00"
             End If
 
-            e.Graphics.DrawString(TotaleImposta & y, FontSmall, Brushes.Black, 250 - (Int(T1.ToString.Length) * 5) + x, 807)
+            e.Graphics.DrawString(TotPiva & Zeri, font5, Brushes.Black, 250 - (Int(IVAT.ToString.Length) * 5) + Spazi, 807)
+            TotImpInt = TotTot20 + TotTot10 + Tot1 + Tot2
+            IVAT = TotImpInt.ToString.Substring(0, (TotImpInt.ToString.IndexOf(",") + 2))
 
-            TotaleImponibile = TImponibileFIVA1 + TImponibileFIVA2 + TImponibileFIVA3 + TImponibileFIVA4
-            T2 = TotaleImponibile.ToString.Substring(0, TotaleImponibile.ToString.IndexOf(",") + 2)
-            If UBound(Split(TotaleImponibile, ",")) = 1 Then
-                If TotaleImponibile.ToString.LastIndexOf(",") = TotaleImponibile.ToString.Length - 2 Then
-                    x = 10
-                    y = "0"
-                ElseIf T2.LastIndexOf(",") = T2.Length - 1 Then
-                    x = 20
-                    y = "00"
+            If UBound(Split(TotImpInt, ",")) = 1 Then
+                If TotImpInt.ToString.LastIndexOf(",") = TotImpInt.ToString.Length - 2 Then
+                    Spazi = 10
+                    Zeri = "0"
                 Else
-                    y = ""
+                    If IVAT.LastIndexOf(",") = IVAT.Length - 1 Then
+                        Spazi = 20
+                        Zeri = "00"
+                    Else
+                        Zeri = ""
+
+
+                    End If
+
                 End If
+
+
             Else
-                x = 0
-                y = ",00"
+                Spazi = 0
+                Zeri = ",00"
             End If
 
-            e.Graphics.DrawString(TotaleImponibile & y, FontSmall, Brushes.Black, 90 - (Int(T2.ToString.Length) * 5) + x, 807)
-            ' Multiplying by 1 turns the three charge boxes into numbers. An empty box counts
-            ' as 0; a non-numeric box raises and goes to the handler.
-            Totale = TotaleImponibile - TotaleImposta + If(TextBox15.Text = "", 0, TextBox15.Text * 1) + If(TextBox16.Text = "", 0, TextBox16.Text * 1) + If(TextBox17.Text = "", 0, TextBox17.Text * 1)
-            T3 = Totale.ToString.Substring(0, Totale.ToString.IndexOf(",") + 2)
-            If UBound(Split(Totale, ",")) = 1 Then
-                If Totale.ToString.LastIndexOf(",") = Totale.ToString.Length - 2 Then
-                    x = 10
-                    y = "0"
-                ElseIf T3.LastIndexOf(",") = T3.Length - 1 Then
-                    x = 20
-                    y = "00"
+            e.Graphics.DrawString(TotImpInt & Zeri, font5, Brushes.Black, 90 - (Int(IVAT.ToString.Length) * 5) + Spazi, 807) 'Totale Imponibile Non Scontato
+            Dim TotTot As Double
+            ' Multiplying by 1 converts each charge text to a number using VB rules. An empty box
+            ' counts as 0; a non-numeric box raises a conversion error and the page ends through
+            ' L0. Example: 500 − 50 + 10 + 0 + 5 = 465.
+            TotTot = TotImpInt - TotPiva + If(TextBox15.Text = "", 0, TextBox15.Text * 1) + If(TextBox16.Text = "", 0, TextBox16.Text * 1) + If(TextBox17.Text = "", 0, TextBox17.Text * 1)
+            IVATot = TotTot.ToString.Substring(0, (TotTot.ToString.IndexOf(",") + 2))
+            If UBound(Split(TotTot, ",")) = 1 Then
+                If TotTot.ToString.LastIndexOf(",") = TotTot.ToString.Length - 2 Then
+                    Spazi = 10
+                    Zeri = "0"
                 Else
-                    y = ""
-                End If
-            Else
-                x = 0
-                y = ",00"
-            End If
-            e.Graphics.DrawString(Totale & y, FontSmall, Brushes.Black, 700 - (Int(Totale.ToString.Length) * 5) + x, 807)
+                    If IVATot.LastIndexOf(",") = IVATot.Length - 1 Then
+                        Spazi = 20
+                        Zeri = "00"
+                    Else
+                        Zeri = ""
 
-            TotaleIva = IvaFIVA1 + IvaFIVA2 + IvaFIVA3 + IvaFIVA4
-            T6 = TotaleIva.ToString.Substring(0, TotaleIva.ToString.IndexOf(",") + 2)
-            If UBound(Split(TotaleIva, ",")) = 1 Then
-                If TotaleIva.ToString.LastIndexOf(",") = TotaleIva.ToString.Length - 2 Then
-                    x = 10
-                    y = "0"
-                ElseIf T6.LastIndexOf(",") = T6.Length - 1 Then
-                    x = 20
-                    y = "00"
+
+                    End If
+
+                End If
+
+            Else
+                Spazi = 0
+                Zeri = ",00"
+            End If
+            e.Graphics.DrawString(TotTot & Zeri, font5, Brushes.Black, 700 - (Int(TotTot.ToString.Length) * 5) + Spazi, 807)
+            Dim IVAA As Double
+            ' Total tax adds the four rate taxes after each has been rounded, not a tax computed
+            ' on the overall sum.
+            IVAA = FIVarr + FIVarr1 + FIVarr2 + FIVarr3
+            IVAT = IVAA.ToString.Substring(0, (IVAA.ToString.IndexOf(",") + 2))
+            If UBound(Split(IVAA, ",")) = 1 Then
+                If IVAA.ToString.LastIndexOf(",") = IVAA.ToString.Length - 2 Then
+                    Spazi = 10
+                    Zeri = "0"
                 Else
-                    y = ""
+                    If IVAT.LastIndexOf(",") = IVAT.Length - 1 Then
+                        Spazi = 20
+                        Zeri = "00"
+                    Else
+                        Zeri = ""
+
+
+                    End If
+
                 End If
+
             Else
-                x = 0
-                y = ",00"
+                Spazi = 0
+                Zeri = ",00"
             End If
 
-            e.Graphics.DrawString(TotaleIva & y, FontSmall, Brushes.Black, 595 - (Int(T6.ToString.Length) * 5) + x, 840)
+            e.Graphics.DrawString(IVAA & Zeri, font5, Brushes.Black, 595 - (Int(IVAT.ToString.Length) * 5) + Spazi, 840)
 
-            ' Transport charges are the first row, second column of DataGridView3.
-            SpesTrasp = Me.DataGridView3.Item(1, 0).Value
-            If UBound(Split(SpesTrasp, ",")) = 1 Then
-                x = 20
-                y = ""
+
+            Dim TOTx As Object
+            TOTx = TotTot + IVAA
+            ' The printed grand total is read from DataGridView3, row 0, column 1, so that grid
+            ' must already hold it when printing starts.
+            TOTx = DataGridView3(1, 0).Value
+            If UBound(Split(TOTx, ",")) = 1 Then
+                Spazi = 20
+                Zeri = ""
             Else
-                x = 0
-                y = ",00"
+                Spazi = 0
+                Zeri = ",00"
             End If
-            e.Graphics.DrawString(SpesTrasp & y, FontSmall, Brushes.Black, 700 - (Int(SpesTrasp.ToString.Length) * 5) + x, 840)
+
+            e.Graphics.DrawString(TOTx & Zeri, font5, Brushes.Black, 700 - (Int(TOTx.ToString.Length) * 5) + Spazi, 840)
+
+
+            ' Charges print as typed, padded to two decimals: "5" becomes "5,00" and "5,5" becomes
+            ' "5,50". They sit at a fixed x.
             If UBound(Split(TextBox15.Text, ",")) = 1 Then
                 If TextBox15.Text.LastIndexOf(",") = TextBox15.Text.Length - 2 Then
-                    x = 10
-                    y = "0"
-                ElseIf TextBox15.Text.LastIndexOf(",") = TextBox15.Text.Length - 1 Then
-                    x = 20
-                    y = "00"
+                    Spazi = 10
+                    Zeri = "0"
                 Else
-                    y = ""
+                    If TextBox15.Text.LastIndexOf(",") = TextBox15.Text.Length - 1 Then
+                        Spazi = 20
+                        Zeri = "00"
+                    Else
+                        Zeri = ""
+
+                    End If
                 End If
             Else
-                x = 0
-                y = ",00"
+                Spazi = 0
+                Zeri = ",00"
             End If
-            e.Graphics.DrawString(TextBox15.Text & y, FontSmall, Brushes.Black, 100, 840)
+            e.Graphics.DrawString(TextBox15.Text & Zeri, font5, Brushes.Black, 100, 840)
+
             If UBound(Split(TextBox16.Text, ",")) = 1 Then
                 If TextBox16.Text.LastIndexOf(",") = TextBox16.Text.Length - 2 Then
-                    x = 10
-                    y = "0"
-                ElseIf TextBox16.Text.LastIndexOf(",") = TextBox16.Text.Length - 1 Then
-                    x = 20
-                    y = "00"
+                    Spazi = 10
+                    Zeri = "0"
                 Else
-                    y = ""
+                    If TextBox16.Text.LastIndexOf(",") = TextBox16.Text.Length - 1 Then
+                        Spazi = 20
+                        Zeri = "00"
+                    Else
+                        Zeri = ""
+
+                    End If
                 End If
             Else
-                x = 0
-                y = ",00"
+                Spazi = 0
+                Zeri = ",00"
             End If
-            e.Graphics.DrawString(TextBox16.Text & y, FontSmall, Brushes.Black, 250, 840)
+            e.Graphics.DrawString(TextBox16.Text & Zeri, font5, Brushes.Black, 250, 840)
+
+
             If UBound(Split(TextBox17.Text, ",")) = 1 Then
                 If TextBox17.Text.LastIndexOf(",") = TextBox17.Text.Length - 2 Then
-                    x = 10
-                    y = "0"
-                ElseIf TextBox17.Text.LastIndexOf(",") = TextBox17.Text.Length - 1 Then
-                    x = 20
-                    y = "00"
+                    Spazi = 10
+                    Zeri = "0"
                 Else
-                    y = ""
+                    If TextBox17.Text.LastIndexOf(",") = TextBox17.Text.Length - 1 Then
+                        Spazi = 20
+                        Zeri = "00"
+                    Else
+                        Zeri = ""
+
+                    End If
                 End If
             Else
-                x = 0
-                y = ",00"
+                Spazi = 0
+                Zeri = ",00"
             End If
-            e.Graphics.DrawString(TextBox17.Text & y, FontSmall, Brushes.Black, 430, 840)
-            ' Ending the job resets every page counter, so the next print starts from the first
-            ' row.
+            e.Graphics.DrawString(TextBox17.Text & Zeri, font5, Brushes.Black, 430, 840)
+
+            ' On the last page this stops the job and resets paging. The next print then restarts
+            ' at page 1, with NumeroRighe and NumPagine taken from the current grid.
             e.HasMorePages = False
+
             STARTC = 0
             ENDC = 0
             NumPagParziale = 1
-
-            NumeroRighe = 0
-            For ii = 0 To DataGridView1.Rows.Count - 1
-                ' Each description counts one line per started 35 characters, plus one.
-                NumeroRighe = NumeroRighe + ((DataGridView1.Rows(ii).Cells(3).Value.ToString.Length - 1) \ 35 + 1)
-            Next
-
-            ' Subtracting 0.01 stops an exact multiple from adding an empty page. With 20 lines
-            ' per page, 45 lines give 3 pages and 40 lines give 2.
-            NumPagine = Int(1 + ((NumeroRighe / RigheAssegnatePerPagina) - 0.01))
+            NumeroRighe = DataGridView1.Rows.Count
+            ' NumPagine = Int(1 + rows / 20 − 0.01) rounds up to whole pages. 40 rows gives
+            ' Int(2.99) = 2, 41 rows gives Int(3.04) = 3, and 0 rows gives 0. The −0.01 stops an
+            ' exact multiple of 20 from adding an empty page.
+            NumPagine = Int(1 + (DataGridView1.Rows.Count / 20 - 0.01))
             RIGHEfatte = 0
-            RigaI = 0
-
         Else
-            ' The page number goes up here. The next PrintPage call then picks up at ENDC.
+            ' Requests another page. NumPagParziale moves on, so the next call takes the next 20
+            ' rows.
             e.HasMorePages = True
             NumPagParziale = NumPagParziale + 1
         End If
-        If objConnection.State = ConnectionState.Open Then objConnection.Close()
-' Normal flow also falls through to this label. Err.Number is 0 then, so nothing is shown or
-' logged.
-ERR_PrintDocument1_PrintPage:
-        FontSuperSmall.Dispose() : FontSmall.Dispose() : FontBold.Dispose() : FontNormal.Dispose() : FontBig.Dispose() : FontMiniPage.Dispose()
-        If Err.Number <> 0 Then
-            If DrID IsNot Nothing AndAlso Not DrID.IsClosed Then DrID.Close()
-            If Dr IsNot Nothing AndAlso Not Dr.IsClosed Then Dr.Close()
-            If objConnection.State = ConnectionState.Open Then objConnection.Close()
-            MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbNewLine & "Contattare il Fornitore del Software per segnalare l'errore.")
-            Dim File As String
-            File = Application.StartupPath & "\Error.log"
-            ' Each error appends one line to Error.log in the startup folder, stamped
-            ' day/month/year and hour:minute.
-            System.IO.File.AppendAllText(File, Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbNewLine)
-        End If
 
+        'Chiudo la connessione
+        If objConnection.State = ConnectionState.Open Then objConnection.Close()
+
+L0:
+        NomeFont.Dispose() : font5.Dispose() : font6.Dispose() : fontTabella.Dispose() : fontPict.Dispose() : fontDati.Dispose()
+        ' Successful pages fall through to here too, hence the check on Err.Number. HasMorePages
+        ' is set only after all drawing, so an earlier error leaves it False and the job ends.
+        If Err.Number <> 0 Then
+            ' In questo esempio si mostrano solo alcuni dettagli dell'errore.
+            MsgBox("Unexpected error" & (Err.Number).ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
+
+            ' Err.Erl reports a line only when statements carry numeric line labels. The date is
+            ' logged as day/month/year without zero padding.
+            System.IO.File.AppendAllText(Application.StartupPath & "\Error.log", Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - " & "Error Number: " & CStr(Err.Number) & " Line:" & CStr(Err.Erl) & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
+            If FattureR IsNot Nothing Then FattureR.Close()
+            If Leggi IsNot Nothing Then Leggi.Close()
+            If objConnection.State = ConnectionState.Open Then objConnection.Close()
+
+        End If
     End Sub
-#End Region
 
 End Class

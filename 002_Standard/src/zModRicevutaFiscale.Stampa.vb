@@ -1,643 +1,567 @@
-Imports System.Data.SqlClient
-Imports System.io
-Imports System.Math
-Imports System.ServiceModel.Channels
-Imports Microsoft.Office.Interop
-Imports Microsoft.Office.Core
-Imports MySql
-
 Partial Public Class zModRicevutaFiscale
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
-    ''' Runs once per printed page. Paging state lives in form fields (STARTC, ENDC, NumPagParziale,
-    ''' NumPagine, RigaI, RIGHEfatte, NumeroRighe), so each call continues where the previous page
-    ''' stopped, and the last page resets that state for the next print run.
+    ''' Runs once per printed page. The page number, page count and row range live in form
+    ''' fields (NumPagParziale, NumPagine, STARTC, ENDC, NumeroRighe, RIGHEfatte). They must be
+    ''' set before the first page and are reset on the last one.
     ''' </summary>
-    Private Sub PrintDocument1_PrintPage(ByVal sender As System.Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument1.PrintPage
-        ' Until the handler switch below, errors are ignored, so a failed connection open or a
-        ' missing background image does not stop the page.
+    Private Sub PrintDocument2_PrintPage(sender As Object, e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument2.PrintPage
+        ' Errors are ignored up to the next On Error line, including opening the connection
+        ' and drawing the background.
         On Error Resume Next
-        Dim objCmd As New MySql.Data.MySqlClient.MySqlCommand
-        Dim DataOdierna As Date
-        Dim NSpazi As Integer = 0
-        Dim Accodamento As String
 
+        Dim rs As New MySql.Data.MySqlClient.MySqlCommand
         If objConnection.State = ConnectionState.Closed Then
             objConnection.Open()
         End If
-        objCmd.Connection = objConnection
+        rs.Connection = objConnection
 
-        Dim fnt, fntngr, fntngrB, fntngrBN, fnttitolo, fntsottotitolo As System.Drawing.Font
-        Dim TestoAperturaIperTesto As MySql.Data.MySqlClient.MySqlCommand
-        Dim DatiTesto As MySql.Data.MySqlClient.MySqlDataReader
-        Dim strLogo As String
+        Dim x As Integer = 0
+        Dim y As String
+        Dim d As Date
+        Dim rscassa As MySql.Data.MySqlClient.MySqlCommand
+        Dim rstcassa As MySql.Data.MySqlClient.MySqlDataReader
 
-        fnt = New Font("Arial", 8)
-        fntngr = New Font("Arial", 10)
-        fntngrB = New Font("Arial", 11, FontStyle.Bold)
-        fntngrBN = New Font("Arial", 10)
-        fnttitolo = New Font("Arial", 16, FontStyle.Bold)
-        fntsottotitolo = New Font("Arial", 7, FontStyle.Bold)
+        Dim f As New Font("Arial", 8)
+        Dim f1 As New Font("Arial", 10)
+        Dim f11 As New Font("Arial", 11, FontStyle.Bold)
+        Dim f2 As New Font("Arial", 10)
+        Dim f3 As New Font("Arial", 16, FontStyle.Bold)
+        Dim fdati As New Font("Arial", 7, FontStyle.Bold)
 
-        ' The background image is drawn first so everything after it lands on top; it fills 800 x
-        ' 1200.
-        e.Graphics.DrawImage(My.Forms.ArcImg.PictureBox1.Image, 0, 0, 800, 1200)
+        ' The background is drawn first so all later text is drawn on top of it.
+        e.Graphics.DrawImage(ArcImg.PictureBox1.Image, 0, 0, 800, 1200)
 
-        ' From here an error jumps to Errore, which reports it and ends the handler. HasMorePages
-        ' then keeps its default of False, so the print job stops after that page.
-        On Error GoTo Errore
+        'DATI DITTA-------------------------------------------------------------
+        On Error GoTo ErrorHandler
 
-        Dim QSelect As String = "Select * FROM DatiFatture"
-        TestoAperturaIperTesto = New MySql.Data.MySqlClient.MySqlCommand(QSelect, objConnection)
-        DatiTesto = TestoAperturaIperTesto.ExecuteReader
+        Dim strd As String = "Select * FROM DatiFatture"
+        rscassa = New MySql.Data.MySqlClient.MySqlCommand(strd, objConnection)
+        rstcassa = rscassa.ExecuteReader
+        ' Only the first row of DatiFatture is used, read by column position: columns 1 to 9
+        ' are the header lines and column 10 is the logo path.
+        rstcassa.Read()
 
-        DatiTesto.Read()
-
-        ' Only the first row of DatiFatture is read. Column 10 holds the logo path and columns 1
-        ' to 9 the header text.
-        strLogo = DatiTesto(10)
-
-        ' With a logo, the header text goes under it in 7 pt bold, 10 px apart from y 111. Without
-        ' one, it starts at y 20 in 11 pt bold, 25 px apart.
-        Dim stringadescrizione As String
-
-        'controlliamo se il file esiste
-        If File.Exists(strLogo) Then
-            'stampiamo logo e testo
-            Dim imgLogo As System.Drawing.Image = System.Drawing.Image.FromFile(strLogo)
+        ' A null in column 10 cannot be converted to String and jumps to ErrorHandler.
+        Dim imglogoFat As String = rstcassa(10)
+        ' When the logo file exists, the header is drawn in 7 pt below the logo. Without it,
+        ' the header uses 11 pt from the top of the page.
+        If System.IO.File.Exists(imglogoFat) Then
+            Dim imgLogo As Image = Image.FromFile(imglogoFat)
             e.Graphics.DrawImage(imgLogo, 40, 10, 200, 100)
             imgLogo.Dispose()
-
-            stringadescrizione = DatiTesto(1).ToString
-            e.Graphics.DrawString(stringadescrizione, fntsottotitolo, System.Drawing.Brushes.Black, 40, 111)
-
-            stringadescrizione = DatiTesto(2).ToString + "   N° " + DatiTesto(3).ToString
-            e.Graphics.DrawString(stringadescrizione, fntsottotitolo, System.Drawing.Brushes.Black, 40, 121)
-
-            stringadescrizione = "CAP " + DatiTesto(4).ToString + " - " + DatiTesto(5).ToString + " - " + DatiTesto(6).ToString
-            e.Graphics.DrawString(stringadescrizione, fntsottotitolo, System.Drawing.Brushes.Black, 40, 131)
-
-            stringadescrizione = "Piva " + DatiTesto(7).ToString + " - CF " + DatiTesto(8).ToString
-            e.Graphics.DrawString(stringadescrizione, fntsottotitolo, System.Drawing.Brushes.Black, 40, 141)
-
-            stringadescrizione = DatiTesto(9).ToString
-            e.Graphics.DrawString(stringadescrizione, fntsottotitolo, System.Drawing.Brushes.Black, 40, 151)
+            Dim strIstituto As String = rstcassa.Item(1).ToString
+            e.Graphics.DrawString(strIstituto, fdati, Brushes.Black, 40, 111)
+            Dim straddress As String = rstcassa.Item(2).ToString + "   N° " + rstcassa.Item(3).ToString
+            e.Graphics.DrawString(straddress, fdati, Brushes.Black, 40, 121)
+            Dim strICap As String = "CAP " + rstcassa.Item(4).ToString + " - " + rstcassa.Item(5).ToString + " - " + rstcassa.Item(6).ToString
+            e.Graphics.DrawString(strICap, fdati, Brushes.Black, 40, 131)
+            Dim strITelefono As String = "Piva " + rstcassa.Item(7).ToString + " - CF " + rstcassa.Item(8).ToString
+            e.Graphics.DrawString(strITelefono, fdati, Brushes.Black, 40, 141)
+            Dim strIDocente As String = rstcassa.Item(9).ToString
+            e.Graphics.DrawString(strIDocente, fdati, Brushes.Black, 40, 151)
         Else
-            'altrimenti solo il testo
-            stringadescrizione = DatiTesto(1).ToString
-            e.Graphics.DrawString(stringadescrizione, fntngrB, System.Drawing.Brushes.Black, 40, 20)
-
-            stringadescrizione = DatiTesto(2).ToString + "   N° " + DatiTesto(3).ToString
-            e.Graphics.DrawString(stringadescrizione, fntngrB, System.Drawing.Brushes.Black, 40, 45)
-
-            stringadescrizione = "CAP " + DatiTesto(4).ToString + " - " + DatiTesto(5).ToString + " - " + DatiTesto(6).ToString
-            e.Graphics.DrawString(stringadescrizione, fntngrB, System.Drawing.Brushes.Black, 40, 70)
-
-            stringadescrizione = "Piva " + DatiTesto(7).ToString + " - CF " + DatiTesto(8).ToString
-            e.Graphics.DrawString(stringadescrizione, fntngrB, System.Drawing.Brushes.Black, 40, 95)
-
-            stringadescrizione = DatiTesto(9).ToString
-            e.Graphics.DrawString(stringadescrizione, fntngrB, System.Drawing.Brushes.Black, 40, 120)
+            Dim strIstituto As String = rstcassa.Item(1).ToString
+            e.Graphics.DrawString(strIstituto, f11, Brushes.Black, 40, 20)
+            Dim straddress As String = rstcassa.Item(2).ToString + "   N° " + rstcassa.Item(3).ToString
+            e.Graphics.DrawString(straddress, f11, Brushes.Black, 40, 45)
+            Dim strICap As String = "CAP " + rstcassa.Item(4).ToString + " - " + rstcassa.Item(5).ToString + " - " + rstcassa.Item(6).ToString
+            e.Graphics.DrawString(strICap, f11, Brushes.Black, 40, 70)
+            Dim strITelefono As String = "Piva " + rstcassa.Item(7).ToString + " - CF " + rstcassa.Item(8).ToString
+            e.Graphics.DrawString(strITelefono, f11, Brushes.Black, 40, 95)
+            Dim strIDocente As String = rstcassa.Item(9).ToString
+            e.Graphics.DrawString(strIDocente, f11, Brushes.Black, 40, 120)
         End If
+        ' The reader is closed before any other command runs, because the connection allows
+        ' only one open reader at a time.
+        rstcassa.Close()
+        'DATI FATTURA----------------
+
+        Dim strVeterinario As String = TextBox20.Text + " " + TextBox19.Text + " " + TextBox21.Text
+        e.Graphics.DrawString(strVeterinario, f1, Brushes.Black, 450, 40)
+        Dim strIndirizzoFAttura As String = "Via " + TextBox4.Text + " N° " + TextBox5.Text
+        e.Graphics.DrawString(strIndirizzoFAttura, f1, Brushes.Black, 450, 60)
+        Dim strCittaFattura As String = TextBox7.Text + " - " + TextBox3.Text + " (" + TextBox22.Text + ")"
+        e.Graphics.DrawString(strCittaFattura, f1, Brushes.Black, 450, 80)
 
 
-        ' Connector/NET allows only one open reader per connection, so the reader is closed before
-        ' the connection is used or closed again.
-        DatiTesto.Close()
+        Dim strNumFatt As String = TextBox8.Text
+        e.Graphics.DrawString(strNumFatt, f1, Brushes.Black, 505, 175)
+        Dim strCodFatt As String = TextBox9.Text
+        e.Graphics.DrawString(strCodFatt, f, Brushes.Black, 640, 175)
 
-        Dim stringaIndirizzoF As String
-        stringaIndirizzoF = TextBox20.Text + " " + TextBox19.Text + " " + TextBox21.Text
-        e.Graphics.DrawString(stringaIndirizzoF, fntngr, System.Drawing.Brushes.Black, 450, 40)
-        'Indirizzo
-        stringaIndirizzoF = "Via " + TextBox4.Text + " N° " + TextBox5.Text
-        e.Graphics.DrawString(stringaIndirizzoF, fntngr, System.Drawing.Brushes.Black, 450, 60)
-        'Città + Prov
-        stringaIndirizzoF = TextBox7.Text + " - " + TextBox3.Text + " (" + TextBox22.Text + ")"
-        e.Graphics.DrawString(stringaIndirizzoF, fntngr, System.Drawing.Brushes.Black, 450, 80)
-
-        stringaIndirizzoF = TextBox8.Text
-        e.Graphics.DrawString(stringaIndirizzoF, fntngr, System.Drawing.Brushes.Black, 505, 175)
-
-        stringaIndirizzoF = TextBox9.Text
-        e.Graphics.DrawString(stringaIndirizzoF, fnt, System.Drawing.Brushes.Black, 640, 175)
-
-        Dim datavisualizzata As String
-        ' The date is built from text and converted with the current culture, so the
-        ' day/month/year order relies on that culture. If conversion fails, the page ends at
-        ' Errore.
+        ' An invalid day, month or year makes the conversion fail and the page end at
+        ' ErrorHandler. The string is read in the current culture's date order.
         On Error Resume Next
-        DataOdierna = GIORNO & "/" & ComboBox9.Text & "/" & ComboBox1.Text
-        If Err.Number <> 0 Then GoTo Errore
-        On Error GoTo Errore
-        datavisualizzata = "Ricevuta Fiscale"
-        e.Graphics.DrawString(datavisualizzata, fntngr, System.Drawing.Brushes.Black, 40, 175)
+        d = CStr(GIORNO) + "/" + ComboBox9.Text + "/" + ComboBox1.Text
+        If Err.Number <> 0 Then GoTo ErrorHandler
+        On Error GoTo ErrorHandler
 
-        datavisualizzata = ComboBox7.Text
-        e.Graphics.DrawString(datavisualizzata, fntngr, System.Drawing.Brushes.Black, 210, 175)
+        Dim strTipoFattura As String = "Ricevuta Fiscale"
+        e.Graphics.DrawString(strTipoFattura, f1, Brushes.Black, 40, 175)
+        Dim strPagamento As String = ComboBox7.Text
+        e.Graphics.DrawString(strPagamento, f1, Brushes.Black, 210, 175)
+        Dim strdata As String = d
+        e.Graphics.DrawString(strdata, f1, Brushes.Black, 280, 175)
+        ' This is the current page over the total, for example 2/3.
+        Dim strpag As String = NumPagParziale & "/" & NumPagine
+        e.Graphics.DrawString(strpag, f1, Brushes.Black, 375, 175)
+        'AREA DESTINATARIO FATTURA
 
-        datavisualizzata = DataOdierna
-        e.Graphics.DrawString(datavisualizzata, fntngr, System.Drawing.Brushes.Black, 280, 175)
-        ' This prints as "current page/total pages".
-        datavisualizzata = NumPagParziale & "/" & NumPagine
-        e.Graphics.DrawString(datavisualizzata, fntngr, System.Drawing.Brushes.Black, 375, 175)
-
-
-        'testo pagamento
-        datavisualizzata = ComboBox4.Text
-        e.Graphics.DrawString(datavisualizzata, fntngr, System.Drawing.Brushes.Black, 40, 240)
-
-        'scadenze
+        Dim strParente As String = ComboBox4.Text
+        e.Graphics.DrawString(strParente, f1, Brushes.Black, 40, 240)
+        'NUMERO SC
         If TextBox23.Text <> "" Then
-            datavisualizzata = "N° sc: " & TextBox23.Text
-            e.Graphics.DrawString(datavisualizzata, fntngr, System.Drawing.Brushes.Black, 40, 205)
+            Dim strsc As String = "N° sc: " + TextBox23.Text
+            e.Graphics.DrawString(strsc, f1, Brushes.Black, 40, 205)
         End If
-
-        ' The exemption line appears only while ComboBox6 is shown, below the rate table.
+        ' The exemption line is printed only while ComboBox6 is shown.
         If ComboBox6.Visible = True Then
-            datavisualizzata = "Iva Esente per " & ComboBox6.Text & " : " & TextBox13.Text
-            e.Graphics.DrawString(datavisualizzata, fntngr, System.Drawing.Brushes.Black, 40, 963)
+            Dim strIvaEsente As String = "Iva Esente per " + ComboBox6.Text + " : " + TextBox13.Text
+            e.Graphics.DrawString(strIvaEsente, f1, Brushes.Black, 40, 963)
+
         End If
 
+        ' STARTC and ENDC carry over between PrintPage calls, so each page starts where the
+        ' previous one ended. With 45 rows the pages cover rows 0-19, 20-39 and 40-44. Only
+        ' the last page runs to NumeroRighe.
         If NumPagParziale >= NumPagine Then
             STARTC = ENDC
             ENDC = NumeroRighe
         Else
             STARTC = ENDC
-            ENDC = ENDC + RigheAssegnatePerPagina
+            ENDC = ENDC + 20
+
         End If
 
-        'dettagli fattura
-        For I As Integer = STARTC To ENDC - 1
+        'Ciclo DI Stampa
+        Dim I As Integer
+        For I = STARTC To ENDC - 1
+            ' RIGHEfatte counts rows already drawn, so a row is drawn only while fewer than
+            ' NumeroRighe rows are done.
             If RIGHEfatte - 1 < NumeroRighe - 1 Then
-
-                'quantità
-                e.Graphics.DrawString(Me.DataGridView1.Rows(RigaI).Cells(2).Value, fntngr, System.Drawing.Brushes.Black, 40, 280 + (I * 25) - ((NumPagParziale - 1) * RigheAssegnatePerPagina) * 25)
-
-                If Me.DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length < 35 Then
-                    'descrizione
-                    e.Graphics.DrawString(Me.DataGridView1.Rows(RigaI).Cells(3).Value, fntngr, System.Drawing.Brushes.Black, 148, 280 + (I * 25) - ((NumPagParziale - 1) * RigheAssegnatePerPagina) * 25)
-
-                    'prezzo
-                    If UBound(Split(Me.DataGridView1.Rows(RigaI).Cells(4).Value.ToString, ",", -1, CompareMethod.Binary)) = 1 Then
-                        NSpazi = 20
-                        Accodamento = ""
-                    Else
-                        NSpazi = 0
-                        Accodamento = ",00"
-                    End If
-                    ' A value with exactly one comma prints as it is, 20 px further right; any
-                    ' other value gets ",00" appended. Right alignment is approximated at 5 px per
-                    ' character, so "12,5" lands at 580 - 20 + 20 = 580, and "12" prints as
-                    ' "12,00" at 580 - 10 = 570.
-                    e.Graphics.DrawString(Me.DataGridView1.Rows(RigaI).Cells(4).Value & Accodamento, fntngr, System.Drawing.Brushes.Black, 580 - Int(Me.DataGridView1.Rows(RigaI).Cells(4).Value.ToString.Length) * 5 + NSpazi, 280 + (I * 25) - ((NumPagParziale - 1) * RigheAssegnatePerPagina) * 25)
-
-                    'importo netto
-                    If UBound(Split(Me.DataGridView1.Rows(RigaI).Cells(5).Value.ToString, ",", -1, CompareMethod.Binary)) = 1 Then
-                        NSpazi = 20
-                        Accodamento = ""
-                    Else
-                        NSpazi = 0
-                        Accodamento = ",00"
-                    End If
-                    e.Graphics.DrawString(Me.DataGridView1.Rows(RigaI).Cells(5).Value & Accodamento, fntngr, System.Drawing.Brushes.Black, 700 - Int(Me.DataGridView1.Rows(RigaI).Cells(5).Value.ToString.Length) * 5 + NSpazi, 280 + (I * 25) - ((NumPagParziale - 1) * RigheAssegnatePerPagina) * 25)
-
-                    RIGHEfatte = RIGHEfatte + 1
+                ' The vertical position subtracts 500 (20 rows of 25) for each earlier page,
+                ' so the first row of every page lands at 280. Row 20 on page 2 gives 280 +
+                ' 500 - 500. The horizontal start moves left 5 units per character as an
+                ' approximate right alignment.
+                e.Graphics.DrawString(DataGridView1.Rows(I).Cells(0).Value & " " & DataGridView1.Rows(I).Cells(1).Value, f1, Brushes.Black, 460 - Int(DataGridView1.Rows(I).Cells(1).Value.ToString.Length) * 5, 280 + (I * 25) - ((NumPagParziale - 1) * 20 * 25))
+                e.Graphics.DrawString(DataGridView1.Rows(I).Cells(2).Value, f1, Brushes.Black, 40, 280 + (I * 25) - ((NumPagParziale - 1) * 20 * 25))
+                e.Graphics.DrawString(DataGridView1.Rows(I).Cells(3).Value, f1, Brushes.Black, 148, 280 + (I * 25) - ((NumPagParziale - 1) * 20 * 25))
+                ' An amount with exactly one comma already has decimals; any other amount gets
+                ' ",00" appended. x shifts decimal amounts 20 units right so both kinds end
+                ' near the same edge. The comma test relies on the current culture writing a
+                ' decimal comma.
+                If UBound(Split(DataGridView1.Rows(I).Cells(4).Value.ToString, ",")) = 1 Then
+                    x = 20
+                    y = ""
                 Else
-                    Dim RigheGenerate As Integer
-                    ' A description of 35 or more characters is split into 35-character pieces,
-                    ' one print line each. For example, 50 characters give Int(50/35)+1 = 2 lines:
-                    ' 35 characters, then 15.
-                    RigheGenerate = (Me.DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length - 1) \ 35 + 1
-                    Dim NumCarDescrizione As Integer = 0
-
-                    For J As Integer = 0 To RigheGenerate - 1
-                        If Me.DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length > (J + 1) * 35 Then
-                            NumCarDescrizione = 35
-                            'Stampa 1
-                            e.Graphics.DrawString(Me.DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Substring(35 * J, NumCarDescrizione), fntngr, System.Drawing.Brushes.Black, 148, 280 + (I * 25) - ((NumPagParziale - 1) * RigheAssegnatePerPagina) * 25)
-                            ' Advancing the loop variable moves later drawing down one line and
-                            ' uses up the page's line range. This puts price, amount and the code
-                            ' columns on the last piece of the description.
-                            I = I + 1
-                        Else
-                            NumCarDescrizione = Me.DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Length - J * 35
-                            'Stampa 2
-                            e.Graphics.DrawString(Me.DataGridView1.Rows(RigaI).Cells(3).Value.ToString.Substring(35 * J, NumCarDescrizione), fntngr, System.Drawing.Brushes.Black, 148, 280 + (I * 25) - ((NumPagParziale - 1) * RigheAssegnatePerPagina) * 25)
-                        End If
-                    Next
-                    ' RIGHEfatte counts print lines, the same unit as NumeroRighe, not grid rows.
-                    RIGHEfatte = RIGHEfatte + RigheGenerate
-                    'prezzo
-
-                    If UBound(Split(Me.DataGridView1.Rows(RigaI).Cells(4).Value.ToString, ",", -1, CompareMethod.Binary)) = 1 Then
-                        NSpazi = 20
-                        Accodamento = ""
-                    Else
-                        NSpazi = 0
-                        Accodamento = ",00"
-                    End If
-                    e.Graphics.DrawString(Me.DataGridView1.Rows(RigaI).Cells(4).Value & Accodamento, fntngr, System.Drawing.Brushes.Black, 580 - Int(Me.DataGridView1.Rows(RigaI).Cells(4).Value.ToString.Length) * 5 + NSpazi, 280 + (I * 25) - ((NumPagParziale - 1) * RigheAssegnatePerPagina) * 25)
-
-                    'importo netto
-                    If UBound(Split(Me.DataGridView1.Rows(RigaI).Cells(5).Value.ToString, ",", -1, CompareMethod.Binary)) = 1 Then
-                        NSpazi = 20
-                        Accodamento = ""
-                    Else
-                        NSpazi = 0
-                        Accodamento = ",00"
-                    End If
-                    e.Graphics.DrawString(Me.DataGridView1.Rows(RigaI).Cells(5).Value & Accodamento, fntngr, System.Drawing.Brushes.Black, 700 - Int(Me.DataGridView1.Rows(RigaI).Cells(5).Value.ToString.Length) * 5 + NSpazi, 280 + (I * 25) - ((NumPagParziale - 1) * RigheAssegnatePerPagina) * 25)
-
+                    x = 0
+                    y = ",00"
                 End If
+                e.Graphics.DrawString(DataGridView1.Rows(I).Cells(4).Value & y, f1, Brushes.Black, 580 - Int(DataGridView1.Rows(I).Cells(4).Value.ToString.Length) * 5 + x, 280 + (I * 25) - ((NumPagParziale - 1) * 20 * 25))
+                If UBound(Split(DataGridView1.Rows(I).Cells(5).Value.ToString, ",")) = 1 Then
+                    x = 20
+                    y = ""
+                Else
+                    x = 0
+                    y = ",00"
+                End If
+                e.Graphics.DrawString(DataGridView1.Rows(I).Cells(5).Value & y, f1, Brushes.Black, 700 - Int(DataGridView1.Rows(I).Cells(5).Value.ToString.Length) * 5 + x, 280 + (I * 25) - ((NumPagParziale - 1) * 20 * 25))
 
-                ' Columns 0 and 1 share one string, right-aligned on the length of column 1 at 5
-                ' px per character.
-                e.Graphics.DrawString(Me.DataGridView1.Rows(RigaI).Cells(0).Value & " " & Me.DataGridView1.Rows(RigaI).Cells(1).Value, fntngr, System.Drawing.Brushes.Black, 460 - Int(Me.DataGridView1.Rows(RigaI).Cells(1).Value.ToString.Length) * 5, 280 + (I * 25) - ((NumPagParziale - 1) * RigheAssegnatePerPagina) * 25)
+                RIGHEfatte = I + 1
             End If
-            RigaI = RigaI + 1
         Next
 
-        'qui finisce il dettaglio
 
-        'TOTALI ORDINE 
+        'AREA DEI PAGAMENTI
         If NumPagParziale >= NumPagine Then
-            ' Totals and the VAT table are drawn only on the last page.
-            Dim ImpImp1, ImpImp2, ImpImp3, ImpImp4 As Double
-            Dim IVAImp1, IVAImp2, IVAImp3, IVAImp4 As Double
-            Dim Sconto1, Sconto2, Sconto3, Sconto4, ScontoTotale As Double
-            Dim ImpTotale, TotDoc As Object
-            Dim ImpNetto, IVATotale As Double
-            Dim ImpImp1S, ImpImp2S, ImpImp3S, ImpImp4S As String
-            Dim IVAImp2S, IVAImp3S, IVAImp4S As String
-            Dim ScontoTotaleS, ImpTotaleS, ImpNettoS, IvaTotaleS As String
-            ImpImp1 = 0
-            ImpImp2 = 0
-            ImpImp3 = 0
-            ImpImp4 = 0
+            Dim iprezzo As Double = 0
+            Dim totiva As Double = 0
+            Dim iprezzo2 As Double = 0
+            Dim iprezzo3 As Double = 0
+            Dim iprezzo4 As Double = 0
+            Dim sommaiva1 As Double = 0
+            Dim sommaiva2 As Double = 0
+            Dim sommaiva3 As Double = 0
+            Dim totale1 As Double = 0
+            Dim iprezzototFiva1 As Double = 0
+            Dim iprezzototFiva2 As Double = 0
+            Dim iprezzototFiva3 As Double = 0
+            Dim iprezzototFiva4 As Double = 0
 
-            IVAImp1 = 0
-            IVAImp2 = 0
-            IVAImp3 = 0
-            IVAImp4 = 0
+            Dim totpagamento As Double = 0
+            Dim Y1 As String = ""
+            Dim Y2 As String = ""
 
-            ScontoTotale = 0
-            Sconto1 = 0
-            Sconto2 = 0
-            Sconto3 = 0
-            Sconto4 = 0
-            ImpTotaleS = ""
-            ImpNettoS = ""
-
-            For R As Integer = 0 To Me.DataGridView1.RowCount - 1
-                ' Rows are bucketed by the text of cell 6 against FIVA1 to FIVA4. Select Case
-                ' takes the first match, so a rate equal to two of them fills only the earlier
-                ' bucket, and a row matching none adds nothing to any bucket.
-                Select Case Me.DataGridView1.Rows(R).Cells(6).Value.ToString
+            Dim A As Integer
+            ' This loop sums every row of the grid, not just this page's rows. Column 6 holds
+            ' the rate, which is matched against FIVA1 to FIVA4. A row matching none of them
+            ' still adds to totale1.
+            For A = 0 To DataGridView1.RowCount - 1
+                Select Case DataGridView1.Rows(A).Cells(6).Value.ToString
                     Case FIVA1
-                        'sommio gli imponibili del'iva 1
-                        ImpImp1 = ImpImp1 + Me.DataGridView1.Rows(R).Cells(5).Value
-                        Sconto1 = Sconto1 + Me.DataGridView1.Rows(R).Cells(7).Value
+                        iprezzo = iprezzo + DataGridView1.Rows(A).Cells(5).Value
+                        iprezzototFiva1 = iprezzototFiva1 + DataGridView1.Rows(A).Cells(7).Value
                     Case FIVA2
-                        'sommio gli imponibili del'iva 2
-                        ImpImp2 = ImpImp2 + Me.DataGridView1.Rows(R).Cells(5).Value
-                        Sconto2 = Sconto2 + Me.DataGridView1.Rows(R).Cells(7).Value
+                        iprezzo2 = iprezzo2 + DataGridView1.Rows(A).Cells(5).Value
+                        iprezzototFiva2 = iprezzototFiva2 + DataGridView1.Rows(A).Cells(7).Value
                     Case FIVA3
-                        ImpImp3 = ImpImp3 + Me.DataGridView1.Rows(R).Cells(5).Value
-                        Sconto3 = Sconto3 + Me.DataGridView1.Rows(R).Cells(7).Value
+                        iprezzo3 = iprezzo3 + DataGridView1.Rows(A).Cells(5).Value
+                        iprezzototFiva3 = iprezzototFiva3 + DataGridView1.Rows(A).Cells(7).Value
                     Case FIVA4
-                        ImpImp4 = ImpImp4 + Me.DataGridView1.Rows(R).Cells(5).Value
-                        Sconto4 = Sconto4 + Me.DataGridView1.Rows(R).Cells(7).Value
+                        iprezzo4 = iprezzo4 + DataGridView1.Rows(A).Cells(5).Value
+                        iprezzototFiva4 = iprezzototFiva4 + DataGridView1.Rows(A).Cells(7).Value
                 End Select
-                ScontoTotale = ScontoTotale + Me.DataGridView1.Rows(R).Cells(7).Value
+                totale1 = totale1 + DataGridView1.Rows(A).Cells(7).Value
+                ' The VAT block is drawn once, when the loop reaches row ENDC - 1, so its sums
+                ' cover rows 0 to ENDC - 1. If ENDC - 1 is not a row index, the block is not
+                ' drawn.
+                If A = ENDC - 1 Then
 
-                ' The rate table is drawn on the last row, once every sum is complete. With no
-                ' grid rows this block never runs.
-                If R = Me.DataGridView1.RowCount - 1 Then
-                    'iva 1
-                    ImpImp1S = ImpImp1.ToString.Substring(0, If(ImpImp1.ToString.IndexOf(",") < 0, ImpImp1.ToString.Length, ImpImp1.ToString.IndexOf(",") + 2))
-                    If UBound(Split(CStr(ImpImp1), ",", -1, CompareMethod.Binary)) = 1 Then
-                        If ImpImp1.ToString.LastIndexOf(",") = ImpImp1.ToString.Length - 2 Then
-                            NSpazi = 10
-                            Accodamento = "0"
-                        ElseIf ImpImp1S.LastIndexOf(",") = ImpImp1S.Length - 1 Then
-                            NSpazi = 20
-                            Accodamento = "00"
+                    'IVA PER SINGOLO IMPONIBILE
+                    Dim arrottamentoiva1 As String = iprezzo.ToString.Substring(0, If(iprezzo.ToString.IndexOf(",") < 0, iprezzo.ToString.Length, iprezzo.ToString.IndexOf(",") + 2))
+                    If UBound(Split(iprezzo, ",")) = 1 Then
+                        If iprezzo.ToString.LastIndexOf(",") = iprezzo.ToString.Length - 2 Then
+                            x = 10
+                            y = "0"
+                        ElseIf arrottamentoiva1.LastIndexOf(",") = arrottamentoiva1.Length - 1 Then
+                            x = 20
+                            y = "00"
                         Else
-                            Accodamento = ""
+                            y = ""
                         End If
                     Else
-                        NSpazi = 0
-                        Accodamento = ",00"
+                        x = 0
+                        y = ",00"
                     End If
-                    e.Graphics.DrawString(FIVA1 & "% " & ComboBox6.Text, fntngr, System.Drawing.Brushes.Black, 54, 873)
-                    e.Graphics.DrawString(ImpImp1 & Accodamento, fntngr, System.Drawing.Brushes.Black, 210 - Int(ImpImp1S.ToString.Length) * 5 + NSpazi, 873)
-                    NSpazi = 0
-                    ' The first rate is the exemption rate: its VAT is always printed as 0, next
-                    ' to the ComboBox6 text.
-                    IVAImp1 = CDbl("0,00")
-                    e.Graphics.DrawString(IVAImp1 & ",00", fntngr, System.Drawing.Brushes.Black, 300 - Int(IVAImp1.ToString.Length) * 5 + NSpazi, 873)
+                    ' The FIVA1 line shows the ComboBox6 text next to the rate, and its tax is
+                    ' printed as zero instead of being computed.
+                    e.Graphics.DrawString(FIVA1 & "% " & ComboBox6.Text, f1, Brushes.Black, 54, 873)
+                    e.Graphics.DrawString(iprezzo & y, f1, Brushes.Black, 210 - Int(arrottamentoiva1.ToString.Length) * 5 + x, 873)
 
-                    'iva 2
-                    ImpImp2S = ImpImp2.ToString.Substring(0, If(ImpImp2.ToString.IndexOf(",") < 0, ImpImp2.ToString.Length, ImpImp2.ToString.IndexOf(",") + 2))
-                    If UBound(Split(CStr(ImpImp2), ",", -1, CompareMethod.Binary)) = 1 Then
-                        If ImpImp2.ToString.LastIndexOf(",") = ImpImp2.ToString.Length - 2 Then
-                            NSpazi = 10
-                            Accodamento = "0"
-                        ElseIf ImpImp2S.LastIndexOf(",") = ImpImp2S.Length - 1 Then
-                            NSpazi = 20
-                            Accodamento = "00"
-                        Else
-                            Accodamento = ""
-                        End If
-                    Else
-                        NSpazi = 0
-                        Accodamento = ",00"
-                    End If
-                    e.Graphics.DrawString(FIVA2 & "%", fntngr, System.Drawing.Brushes.Black, 97, 895)
-                    e.Graphics.DrawString(ImpImp2 & Accodamento, fntngr, System.Drawing.Brushes.Black, 210 - Int(ImpImp2S.ToString.Length) * 5 + NSpazi, 895)
-                    ' VAT is charged on the taxable amount less its discounts and rounded to cents
-                    ' away from zero. For example, 100 taxable with a 10 discount at 22 gives
-                    ' 19,8, printed as 19,80.
-                    IVAImp2 = (ImpImp2 - Sconto2) / 100 * FIVA2
-                    IVAImp2 = Math.Round(IVAImp2, 2, MidpointRounding.AwayFromZero)
-                    IVAImp2S = IVAImp2.ToString.Substring(0, If(IVAImp2.ToString.IndexOf(",") < 0, IVAImp2.ToString.Length, IVAImp2.ToString.IndexOf(",") + 2))
-                    If UBound(Split(CStr(IVAImp2), ",", -1, CompareMethod.Binary)) = 1 Then
-                        If IVAImp2.ToString.LastIndexOf(",") = IVAImp2.ToString.Length - 2 Then
-                            NSpazi = 10
-                            Accodamento = "0"
-                        ElseIf IVAImp2S.LastIndexOf(",") = IVAImp2S.Length - 1 Then
-                            NSpazi = 20
-                            Accodamento = "00"
-                        Else
-                            Accodamento = ""
-                        End If
-                    Else
-                        NSpazi = 0
-                        Accodamento = ",00"
-                    End If
-                    e.Graphics.DrawString(IVAImp2 & Accodamento, fntngr, System.Drawing.Brushes.Black, 300 - Int(IVAImp2S.ToString.Length) * 5 + NSpazi, 895)
+                    x = 0
 
-                    'iva 3
-                    ImpImp3S = ImpImp3.ToString.Substring(0, If(ImpImp3.ToString.IndexOf(",") < 0, ImpImp3.ToString.Length, ImpImp3.ToString.IndexOf(",") + 2))
-                    If UBound(Split(CStr(ImpImp3), ",", -1, CompareMethod.Binary)) = 1 Then
-                        If ImpImp3.ToString.LastIndexOf(",") = ImpImp3.ToString.Length - 2 Then
-                            NSpazi = 10
-                            Accodamento = "0"
-                        ElseIf ImpImp3S.LastIndexOf(",") = ImpImp3S.Length - 1 Then
-                            NSpazi = 20
-                            Accodamento = "00"
-                        Else
-                            Accodamento = ""
-                        End If
-                    Else
-                        NSpazi = 0
-                        Accodamento = ",00"
-                    End If
-                    e.Graphics.DrawString(FIVA3 & "%", fntngr, System.Drawing.Brushes.Black, 90, 917)
-                    e.Graphics.DrawString(ImpImp3 & Accodamento, fntngr, System.Drawing.Brushes.Black, 210 - Int(ImpImp3S.ToString.Length) * 5 + NSpazi, 917)
-                    IVAImp3 = (ImpImp3 - Sconto3) / 100 * FIVA3
-                    IVAImp3 = Math.Round(IVAImp3, 2, MidpointRounding.AwayFromZero)
-                    IVAImp3S = IVAImp3.ToString.Substring(0, If(IVAImp3.ToString.IndexOf(",") < 0, IVAImp3.ToString.Length, IVAImp3.ToString.IndexOf(",") + 2))
-                    If UBound(Split(CStr(IVAImp3), ",", -1, CompareMethod.Binary)) = 1 Then
-                        If IVAImp3.ToString.LastIndexOf(",") = IVAImp3.ToString.Length - 2 Then
-                            NSpazi = 10
-                            Accodamento = "0"
-                        ElseIf IVAImp3S.LastIndexOf(",") = IVAImp3S.Length - 1 Then
-                            NSpazi = 20
-                            Accodamento = "00"
-                        Else
-                            Accodamento = ""
-                        End If
-                    Else
-                        NSpazi = 0
-                        Accodamento = ",00"
-                    End If
-                    e.Graphics.DrawString(IVAImp3 & Accodamento, fntngr, System.Drawing.Brushes.Black, 300 - Int(IVAImp3S.ToString.Length) * 5 + NSpazi, 917)
+                    'IVA SINGOLA IVA
+                    totiva = "0,00"
+                    e.Graphics.DrawString(totiva & ",00", f1, Brushes.Black, 300 - Int(totiva.ToString.Length) * 5 + x, 873)
 
-                    'iva 4
-                    ImpImp4S = ImpImp4.ToString.Substring(0, If(ImpImp4.ToString.IndexOf(",") < 0, ImpImp4.ToString.Length, ImpImp4.ToString.IndexOf(",") + 2))
-                    If UBound(Split(ImpImp4S, ",", -1, CompareMethod.Binary)) = 1 Then
-                        If ImpImp4.ToString.LastIndexOf(",") = ImpImp4.ToString.Length - 2 Then
-                            NSpazi = 10
-                            Accodamento = "0"
-                        ElseIf ImpImp4S.LastIndexOf(",") = ImpImp4S.Length - 1 Then
-                            NSpazi = 20
-                            Accodamento = "00"
+                    'CASO 2
+                    Dim arrottamentoiva2 As String = iprezzo2.ToString.Substring(0, If(iprezzo2.ToString.IndexOf(",") < 0, iprezzo2.ToString.Length, iprezzo2.ToString.IndexOf(",") + 2))
+                    If UBound(Split(iprezzo2, ",")) = 1 Then
+                        If iprezzo2.ToString.LastIndexOf(",") = iprezzo2.ToString.Length - 2 Then
+                            x = 10
+                            y = "0"
+                        ElseIf arrottamentoiva2.LastIndexOf(",") = arrottamentoiva2.Length - 1 Then
+                            x = 20
+                            y = "00"
                         Else
-                            Accodamento = ""
+                            y = ""
                         End If
                     Else
-                        NSpazi = 0
-                        Accodamento = ",00"
+                        x = 0
+                        y = ",00"
                     End If
-                    e.Graphics.DrawString(FIVA4 & "%", fntngr, System.Drawing.Brushes.Black, 90, 939)
-                    e.Graphics.DrawString(ImpImp4 & Accodamento, fntngr, System.Drawing.Brushes.Black, 210 - Int(ImpImp4S.ToString.Length) * 5 + NSpazi, 939)
-                    IVAImp4 = (ImpImp4 - Sconto4) / 100 * FIVA4
-                    IVAImp4 = Math.Round(IVAImp4, 2, MidpointRounding.AwayFromZero)
-                    IVAImp4S = IVAImp4.ToString.Substring(0, If(IVAImp4.ToString.IndexOf(",") < 0, IVAImp4.ToString.Length, IVAImp4.ToString.IndexOf(",") + 2))
-                    If UBound(Split(CStr(IVAImp4), ",", -1, CompareMethod.Binary)) = 1 Then
-                        If IVAImp4.ToString.LastIndexOf(",") = IVAImp4.ToString.Length - 2 Then
-                            NSpazi = 10
-                            Accodamento = "0"
-                        ElseIf IVAImp4S.LastIndexOf(",") = IVAImp4S.Length - 1 Then
-                            NSpazi = 20
-                            Accodamento = "00"
+                    e.Graphics.DrawString(FIVA2 & "%", f1, Brushes.Black, 97, 895)
+                    e.Graphics.DrawString(iprezzo2 & y, f1, Brushes.Black, 210 - Int(arrottamentoiva2.ToString.Length) * 5 + x, 895)
+
+                    ' Tax per rate is (column 5 total - column 7 total) / 100 * rate, rounded
+                    ' half away from zero to cents. For example, (110 - 10) / 100 * 22 = 22.
+                    sommaiva1 = (iprezzo2 - iprezzototFiva2) / 100 * FIVA2
+                    sommaiva1 = Math.Round(sommaiva1, 2, MidpointRounding.AwayFromZero)
+
+                    Dim arrottamentoiva3 As String = sommaiva1.ToString.Substring(0, If(sommaiva1.ToString.IndexOf(",") < 0, sommaiva1.ToString.Length, sommaiva1.ToString.IndexOf(",") + 2))
+                    If UBound(Split(sommaiva1, ",")) = 1 Then
+                        If sommaiva1.ToString.LastIndexOf(",") = sommaiva1.ToString.Length - 2 Then
+                            x = 10
+                            y = "0"
+                        ElseIf arrottamentoiva3.LastIndexOf(",") = arrottamentoiva3.Length - 1 Then
+                            x = 20
+                            y = "00"
                         Else
-                            Accodamento = ""
+                            y = ""
                         End If
                     Else
-                        NSpazi = 0
-                        Accodamento = ",00"
+                        x = 0
+                        y = ",00"
                     End If
-                    e.Graphics.DrawString(IVAImp4 & Accodamento, fntngr, System.Drawing.Brushes.Black, 300 - Int(IVAImp4S.ToString.Length) * 5 + NSpazi, 939)
+                    e.Graphics.DrawString(sommaiva1 & y, f1, Brushes.Black, 300 - Int(arrottamentoiva3.ToString.Length) * 5 + x, 895)
+
+                    'CASO 3
+                    Dim arrottamentoiva5 As String = iprezzo3.ToString.Substring(0, If(iprezzo3.ToString.IndexOf(",") < 0, iprezzo3.ToString.Length, iprezzo3.ToString.IndexOf(",") + 2))
+                    If UBound(Split(iprezzo3, ",")) = 1 Then
+                        If iprezzo3.ToString.LastIndexOf(",") = iprezzo3.ToString.Length - 2 Then
+                            x = 10
+                            y = "0"
+                        ElseIf arrottamentoiva5.LastIndexOf(",") = arrottamentoiva5.Length - 1 Then
+                            x = 20
+                            y = "00"
+                        Else
+                            y = ""
+                        End If
+                    Else
+                        x = 0
+                        y = ",00"
+                    End If
+                    e.Graphics.DrawString(FIVA3 & "%", f1, Brushes.Black, 90, 917)
+                    e.Graphics.DrawString(iprezzo3 & y, f1, Brushes.Black, 210 - Int(arrottamentoiva5.ToString.Length) * 5 + x, 917)
+
+                    sommaiva2 = (iprezzo3 - iprezzototFiva3) / 100 * FIVA3
+                    sommaiva2 = Math.Round(sommaiva2, 2, MidpointRounding.AwayFromZero)
+
+                    Dim arrottamentoiva6 As String = sommaiva2.ToString.Substring(0, If(sommaiva2.ToString.IndexOf(",") < 0, sommaiva2.ToString.Length, sommaiva2.ToString.IndexOf(",") + 2))
+                    If UBound(Split(sommaiva2, ",")) = 1 Then
+                        If sommaiva2.ToString.LastIndexOf(",") = sommaiva2.ToString.Length - 2 Then
+                            x = 10
+                            y = "0"
+                        ElseIf arrottamentoiva6.LastIndexOf(",") = arrottamentoiva6.Length - 1 Then
+                            x = 20
+                            y = "00"
+                        Else
+                            y = ""
+                        End If
+                    Else
+                        x = 0
+                        y = ",00"
+                    End If
+                    e.Graphics.DrawString(sommaiva2 & y, f1, Brushes.Black, 300 - Int(arrottamentoiva6.ToString.Length) * 5 + x, 917)
+
+                    'CASO 4
+                    Dim arrottamentoiva7 As String = iprezzo4.ToString.Substring(0, If(iprezzo4.ToString.IndexOf(",") < 0, iprezzo4.ToString.Length, iprezzo4.ToString.IndexOf(",") + 2))
+                    If UBound(Split(arrottamentoiva7, ",")) = 1 Then
+                        If iprezzo4.ToString.LastIndexOf(",") = iprezzo4.ToString.Length - 2 Then
+                            x = 10
+                            y = "0"
+                        ElseIf arrottamentoiva7.LastIndexOf(",") = arrottamentoiva7.Length - 1 Then
+                            x = 20
+                            y = "00"
+                        Else
+                            y = ""
+                        End If
+                    Else
+                        x = 0
+                        y = ",00"
+                    End If
+                    e.Graphics.DrawString(FIVA4 & "%", f1, Brushes.Black, 90, 939)
+                    e.Graphics.DrawString(iprezzo4 & y, f1, Brushes.Black, 210 - Int(arrottamentoiva7.ToString.Length) * 5 + x, 939)
+
+                    sommaiva3 = (iprezzo4 - iprezzototFiva4) / 100 * FIVA4
+                    sommaiva3 = Math.Round(sommaiva3, 2, MidpointRounding.AwayFromZero)
+
+                    Dim arrottamentoiva8 As String = sommaiva3.ToString.Substring(0, If(sommaiva3.ToString.IndexOf(",") < 0, sommaiva3.ToString.Length, sommaiva3.ToString.IndexOf(",") + 2))
+                    If UBound(Split(sommaiva3, ",")) = 1 Then
+                        If sommaiva3.ToString.LastIndexOf(",") = sommaiva3.ToString.Length - 2 Then
+                            x = 10
+                            y = "0"
+                        ElseIf arrottamentoiva8.LastIndexOf(",") = arrottamentoiva8.Length - 1 Then
+                            x = 20
+                            y = "00"
+                        Else
+                            y = ""
+                        End If
+                    Else
+                        x = 0
+                        y = ",00"
+                    End If
+                    e.Graphics.DrawString(sommaiva3 & y, f1, Brushes.Black, 300 - Int(arrottamentoiva8.ToString.Length) * 5 + x, 939)
+
+
                 End If
-            Next
 
-            'sconto totale
-            ScontoTotale = Sconto1 + Sconto2 + Sconto3 + Sconto4
-            ScontoTotaleS = ScontoTotale.ToString.Substring(0, If(ScontoTotale.ToString.IndexOf(",") < 0, ScontoTotale.ToString.Length, ScontoTotale.ToString.IndexOf(",") + 2))
-            If UBound(Split(CStr(ScontoTotale), ",", -1, CompareMethod.Binary)) = 1 Then
-                If ScontoTotale.ToString.LastIndexOf(",") = ScontoTotale.ToString.Length - 2 Then
-                    NSpazi = 10
-                    Accodamento = "0"
-                ElseIf ScontoTotaleS.LastIndexOf(",") = ScontoTotaleS.Length - 1 Then
-                    NSpazi = 20
-                    Accodamento = "00"
+            Next A
+
+            'somma iva P1
+            totpagamento = iprezzototFiva1 + iprezzototFiva2 + iprezzototFiva3 + iprezzototFiva4
+            Dim arrottamentoiva10 As String = totpagamento.ToString.Substring(0, If(totpagamento.ToString.IndexOf(",") < 0, totpagamento.ToString.Length, totpagamento.ToString.IndexOf(",") + 2))
+            If UBound(Split(totpagamento, ",")) = 1 Then
+                If totpagamento.ToString.LastIndexOf(",") = totpagamento.ToString.Length - 2 Then
+                    x = 10
+                    y = "0"
+                ElseIf arrottamentoiva10.LastIndexOf(",") = arrottamentoiva10.Length - 1 Then
+                    x = 20
+                    y = "00"
                 Else
-                    Accodamento = ""
+                    y = ""
                 End If
             Else
-                NSpazi = 0
-                Accodamento = ",00"
+                x = 0
+                y = ",00"
             End If
-            e.Graphics.DrawString(ScontoTotale & Accodamento, fntngr, System.Drawing.Brushes.Black, 250 - Int(ScontoTotaleS.ToString.Length) * 5 + NSpazi, 807)
+            e.Graphics.DrawString(totpagamento & y, f1, Brushes.Black, 250 - Int(arrottamentoiva10.ToString.Length) * 5 + x, 807)
 
-            'imponibile totale
-            ImpTotale = ImpImp1 + ImpImp2 + ImpImp3 + ImpImp4
-            ImpTotaleS = ImpTotale.ToString.Substring(0, If(ImpTotale.ToString.IndexOf(",") < 0, ImpTotale.ToString.Length, ImpTotale.ToString.IndexOf(",") + 2))
-            If UBound(Split(CStr(ImpTotale), ",", -1, CompareMethod.Binary)) = 1 Then
-                If ImpTotale.ToString.LastIndexOf(",") = ImpTotale.ToString.Length - 2 Then
-                    NSpazi = 10
-                    Accodamento = "0"
-                ElseIf ImpTotaleS.LastIndexOf(",") = ImpTotaleS.Length - 1 Then
-                    NSpazi = 20
-                    Accodamento = "00"
+
+            'IVA TOTALE
+            Dim imponibile As Object = iprezzo + iprezzo2 + iprezzo3 + iprezzo4
+            Y1 = imponibile.ToString.Substring(0, If(imponibile.ToString.IndexOf(",") < 0, imponibile.ToString.Length, imponibile.ToString.IndexOf(",") + 2))
+            If UBound(Split(imponibile, ",")) = 1 Then
+                If imponibile.ToString.LastIndexOf(",") = imponibile.ToString.Length - 2 Then
+                    x = 10
+                    y = "0"
+                ElseIf Y1.LastIndexOf(",") = Y1.Length - 1 Then
+                    x = 20
+                    y = "00"
                 Else
-                    Accodamento = ""
+                    y = ""
                 End If
             Else
-                NSpazi = 0
-                Accodamento = ",00"
+                x = 0
+                y = ",00"
             End If
-            e.Graphics.DrawString(ImpTotale & Accodamento, fntngr, System.Drawing.Brushes.Black, 90 - Int(ImpTotaleS.ToString.Length) * 5 + NSpazi, 807)
+            e.Graphics.DrawString(imponibile & y, f1, Brushes.Black, 90 - Int(Y1.ToString.Length) * 5 + x, 807)
 
-            'imponibile netto con le spese
-            ImpNetto = ImpTotale - ScontoTotale + If(TextBox15.Text = "", 0, TextBox15.Text * 1) + If(TextBox16.Text = "", 0, TextBox16.Text * 1) + If(TextBox17.Text = "", 0, TextBox17.Text * 1)
-            ImpNettoS = ImpNetto.ToString.Substring(0, If(ImpNetto.ToString.IndexOf(",") < 0, ImpNetto.ToString.Length, ImpNetto.ToString.IndexOf(",") + 2))
-            If UBound(Split(CStr(ImpNetto), ",", -1, CompareMethod.Binary)) = 1 Then
-                If ImpNetto.ToString.LastIndexOf(",") = ImpNetto.ToString.Length - 2 Then
-                    NSpazi = 10
-                    Accodamento = "0"
-                ElseIf ImpNettoS.LastIndexOf(",") = ImpNettoS.Length - 1 Then
-                    NSpazi = 20
-                    Accodamento = "00"
+            'scritta totale
+            Dim totefat1 As Double
+            ' The instalment boxes are converted to numbers by "* 1". Empty or non-numeric
+            ' text fails the conversion and jumps to ErrorHandler.
+            totefat1 = imponibile - totpagamento + ((TextBox15.Text) * 1) + ((TextBox16.Text) * 1) + ((TextBox17.Text) * 1)
+            Y2 = (totefat1).ToString.Substring(0, If(totefat1.ToString.IndexOf(",") < 0, totefat1.ToString.Length, totefat1.ToString.IndexOf(",") + 2))
+            If UBound(Split(totefat1, ",")) = 1 Then
+                If totefat1.ToString.LastIndexOf(",") = totefat1.ToString.Length - 2 Then
+                    x = 10
+                    y = "0"
+                ElseIf Y2.LastIndexOf(",") = Y2.Length - 1 Then
+                    x = 20
+                    y = "00"
                 Else
-                    Accodamento = ""
+                    y = ""
                 End If
             Else
-                NSpazi = 0
-                Accodamento = ",00"
+                x = 0
+                y = ",00"
             End If
-            e.Graphics.DrawString(ImpNetto & Accodamento, fntngr, System.Drawing.Brushes.Black, 700 - Int(ImpNetto.ToString.Length) * 5 + NSpazi, 807)
+            e.Graphics.DrawString(totefat1 & y, f1, Brushes.Black, 700 - Int(totefat1.ToString.Length) * 5 + x, 807)
 
-            'iva totale
-            IVATotale = IVAImp1 + IVAImp2 + IVAImp3 + IVAImp4
-            IvaTotaleS = IVATotale.ToString.Substring(0, If(IVATotale.ToString.IndexOf(",") < 0, IVATotale.ToString.Length, IVATotale.ToString.IndexOf(",") + 2))
-            If UBound(Split(CStr(IVATotale), ",", -1, CompareMethod.Binary)) = 1 Then
-                If IVATotale.ToString.LastIndexOf(",") = IVATotale.ToString.Length - 2 Then
-                    NSpazi = 10
-                    Accodamento = "0"
-                ElseIf IvaTotaleS.LastIndexOf(",") = IvaTotaleS.Length - 1 Then
-                    NSpazi = 20
-                    Accodamento = "00"
+            'NETTO A PAGARE
+            Dim totnetto As Double
+            ' This is the sum of the computed taxes; the FIVA1 rate adds zero.
+            totnetto = totiva + sommaiva1 + sommaiva2 + sommaiva3
+
+            Dim totnetto1 As String = totnetto.ToString.Substring(0, If(totnetto.ToString.IndexOf(",") < 0, totnetto.ToString.Length, totnetto.ToString.IndexOf(",") + 2))
+            If UBound(Split(totnetto, ",")) = 1 Then
+                If totnetto.ToString.LastIndexOf(",") = totnetto.ToString.Length - 2 Then
+                    x = 10
+                    y = "0"
+                ElseIf totnetto1.LastIndexOf(",") = totnetto1.Length - 1 Then
+                    x = 20
+                    y = "00"
                 Else
-                    Accodamento = ""
+                    y = ""
                 End If
             Else
-                NSpazi = 0
-                Accodamento = ",00"
+                x = 0
+                y = ",00"
             End If
-            e.Graphics.DrawString(IVATotale & Accodamento, fntngr, System.Drawing.Brushes.Black, 595 - Int(IvaTotaleS.ToString.Length) * 5 + NSpazi, 840)
+            e.Graphics.DrawString(totnetto & y, f1, Brushes.Black, 595 - Int(totnetto1.ToString.Length) * 5 + x, 840)
 
-            'totale documento
-            TotDoc = ImpNetto + IVATotale
-            TotDoc = DataGridView3(1, 0).Value
-            If UBound(Split(CStr(TotDoc), ",", -1, CompareMethod.Binary)) = 1 Then
-                NSpazi = 20
-                Accodamento = ""
+            Dim prezzofatt As Object
+            prezzofatt = totefat1 + totnetto
+            ' The amount printed in this slot is DataGridView3 column 1 of row 0.
+            prezzofatt = DataGridView3.Item(1, 0).Value
+            If UBound(Split(prezzofatt, ",")) = 1 Then
+                x = 20
+                y = ""
             Else
-                NSpazi = 0
-                Accodamento = ",00"
+                x = 0
+                y = ",00"
             End If
-            e.Graphics.DrawString(TotDoc & Accodamento, fntngr, System.Drawing.Brushes.Black, 700 - Int(TotDoc.ToString.Length) * 5 + NSpazi, 840)
+            e.Graphics.DrawString(prezzofatt & y, f1, Brushes.Black, 700 - Int(prezzofatt.ToString.Length) * 5 + x, 840)
 
-            'spese
-            If UBound(Split(TextBox15.Text, ",", -1, CompareMethod.Binary)) = 1 Then
+            'Stampo Rate
+            If UBound(Split(TextBox15.Text, ",")) = 1 Then
                 If TextBox15.Text.LastIndexOf(",") = TextBox15.Text.Length - 2 Then
-                    NSpazi = 10
-                    Accodamento = "0"
+                    x = 10
+                    y = "0"
                 ElseIf TextBox15.Text.LastIndexOf(",") = TextBox15.Text.Length - 1 Then
-                    NSpazi = 20
-                    Accodamento = "00"
+                    x = 20
+                    y = "00"
                 Else
-                    Accodamento = ""
+                    y = ""
                 End If
             Else
-                NSpazi = 0
-                Accodamento = ",00"
+                x = 0
+                y = ",00"
             End If
-            ' Charges are printed as typed, with missing decimal zeros appended, at fixed x
-            ' positions.
-            e.Graphics.DrawString(TextBox15.Text & Accodamento, fntngr, System.Drawing.Brushes.Black, 100, 840)
 
-            If UBound(Split(TextBox16.Text, ",", -1, CompareMethod.Binary)) = 1 Then
+            e.Graphics.DrawString(TextBox15.Text + y, f1, Brushes.Black, 100, 840)
+
+            If UBound(Split(TextBox16.Text, ",")) = 1 Then
                 If TextBox16.Text.LastIndexOf(",") = TextBox16.Text.Length - 2 Then
-                    NSpazi = 10
-                    Accodamento = "0"
+                    x = 10
+                    y = "0"
                 ElseIf TextBox16.Text.LastIndexOf(",") = TextBox16.Text.Length - 1 Then
-                    NSpazi = 20
-                    Accodamento = "00"
+                    x = 20
+                    y = "00"
                 Else
-                    Accodamento = ""
+                    y = ""
                 End If
             Else
-                NSpazi = 0
-                Accodamento = ",00"
+                x = 0
+                y = ",00"
             End If
-            e.Graphics.DrawString(TextBox16.Text & Accodamento, fntngr, System.Drawing.Brushes.Black, 250, 840)
+            e.Graphics.DrawString(TextBox16.Text + y, f1, Brushes.Black, 250, 840)
 
-            If UBound(Split(TextBox17.Text, ",", -1, CompareMethod.Binary)) = 1 Then
+            If UBound(Split(TextBox17.Text, ",")) = 1 Then
                 If TextBox17.Text.LastIndexOf(",") = TextBox17.Text.Length - 2 Then
-                    NSpazi = 10
-                    Accodamento = "0"
+                    x = 10
+                    y = "0"
                 ElseIf TextBox17.Text.LastIndexOf(",") = TextBox17.Text.Length - 1 Then
-                    NSpazi = 20
-                    Accodamento = "00"
+                    x = 20
+                    y = "00"
                 Else
-                    Accodamento = ""
+                    y = ""
                 End If
             Else
-                NSpazi = 0
-                Accodamento = ",00"
+                x = 0
+                y = ",00"
             End If
-            e.Graphics.DrawString(TextBox17.Text & Accodamento, fntngr, System.Drawing.Brushes.Black, 430, 840)
+            e.Graphics.DrawString(TextBox17.Text + y, f1, Brushes.Black, 430, 840)
 
-            'qui prepariamo pagine
+
+            ' This resets the shared page state for the next print. The counters go back to
+            ' the start, and the row and page counts are taken from the current grid.
             e.HasMorePages = False
-            ' This resets the paging state for the next print run, since the fields outlive this
-            ' call.
             STARTC = 0
             ENDC = 0
             NumPagParziale = 1
-            NumeroRighe = 0
+            NumeroRighe = DataGridView1.Rows.Count
+            ' The page count rounds up without adding a page at exact multiples of 20. For
+            ' example, 45 rows gives Int(1 + 2.25 - 0.01) = 3, 40 rows gives Int(2.99) = 2,
+            ' and 41 rows gives Int(3.04) = 3.
+            NumPagine = Int(1 + ((DataGridView1.Rows.Count / 20) - 0.01))
 
-            For J As Integer = 0 To Me.DataGridView1.Rows.Count - 1
-                ' Each row needs (length - 1) \ 35 + 1 print lines, so a 40-character description
-                ' counts as 2.
-                NumeroRighe = NumeroRighe + ((Me.DataGridView1.Rows(J).Cells(3).Value.ToString.Length - 1) \ 35 + 1)
-            Next
-            'qui calcoliamo il numero delle pagine
-            NumPagine = Int(1 + (NumeroRighe / RigheAssegnatePerPagina - 0.01))
-            ' The page count above rounds up: 40 lines at 20 per page give Int(1 + 1,99) = 2, and
-            ' 41 give 3. An empty grid gives 0.
             RIGHEfatte = 0
         Else
-            ' Another page follows, and STARTC and ENDC carry over to it.
+            ' ENDC is kept so that the next call starts at the next row.
             e.HasMorePages = True
             NumPagParziale = NumPagParziale + 1
         End If
-        ' The Errore block also runs after this with Err.Number 0, so nothing is reported.
+        ' This is reached only on the normal path. Each page reopens the connection at its
+        ' start, so closing here is safe for the following page.
         If objConnection.State = ConnectionState.Open Then
             objConnection.Close()
         End If
-
-Errore:
+ErrorHandler:
+        f.Dispose() : f1.Dispose() : f11.Dispose() : f2.Dispose() : f3.Dispose() : fdati.Dispose()
+        'ERROR HANDLING 
         If Err.Number <> 0 Then
-            MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
-            ' Each error appends one line to Error.log in the application folder, with
-            ' day/month/year, hour:minute, error number and description.
-            System.IO.File.AppendAllText(Application.StartupPath & "\Error.log", Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
-            If DatiTesto IsNot Nothing AndAlso Not DatiTesto.IsClosed Then DatiTesto.Close()
+            If rstcassa IsNot Nothing AndAlso Not rstcassa.IsClosed Then rstcassa.Close()
             If objConnection.State = ConnectionState.Open Then objConnection.Close()
             STARTC = 0
             ENDC = 0
             NumPagParziale = 1
+            NumeroRighe = DataGridView1.Rows.Count
+            NumPagine = Int(1 + ((DataGridView1.Rows.Count / 20) - 0.01))
             RIGHEfatte = 0
+            MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & _
+                "Contattare il Fornitore del Software per segnalare l'errore.")
+            ' Inserisci in un file di log
+            Dim percorso As String = Application.StartupPath & "\Error.log"
+            ' Errors are appended to Error.log in the application folder, with an unpadded
+            ' day/month/year and hour:minute stamp.
+            IO.File.AppendAllText(percorso, Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & Date.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
         Else
-
+            Exit Sub
         End If
-        fnt.Dispose() : fntngr.Dispose() : fntngrB.Dispose() : fntngrBN.Dispose() : fnttitolo.Dispose() : fntsottotitolo.Dispose()
-    End Sub
 
+    End Sub
 End Class
