@@ -184,7 +184,7 @@ Public Class FatturePA
     ' zFatturePA, which saves the document and its e-invoice in the remote database and writes the
     ' XML with the invoice's data.
     <Test>
-    Public Sub ZFatturePAComponeSalvaEGeneraXMLSuMariaDB()
+    Public Sub zFatturePAComponeSalvaEGeneraXMLSuMariaDB()
         Dim messaggi As New List(Of String)
         Dim principale As Standard.Principale = Accedi(messaggi)
         Dim xml As String = Path.Combine(Application.StartupPath, "IT01234567890_00001.xml")
@@ -218,7 +218,7 @@ Public Class FatturePA
     ' XML written into the folder the dialog proposes) and FIRMATA with the signed file, then
     ' sent by PEC through the SMTP stand-in (127.0.0.1:2526) and marked sent.
     <Test>
-    Public Sub ZFatturePASegnaEInviaTramitePECLaFatturaFirmataSuMariaDB()
+    Public Sub zFatturePASegnaEInviaTramitePECLaFatturaFirmataSuMariaDB()
         Dim messaggi As New List(Of String)
         Dim principale As Standard.Principale = Accedi(messaggi)
         Dim firmato As String = FileFirmato()

@@ -16,7 +16,7 @@ Public Class FatturePACompositore
 
     ' The same on MariaDB, where the menu item opens zFatturePA.
     <Test>
-    Public Sub ZFatturePAVisteConArt73ECassaSuUnaSolaAliquota()
+    Public Sub zFatturePAVisteConArt73ECassaSuUnaSolaAliquota()
         Viste(True)
     End Sub
 

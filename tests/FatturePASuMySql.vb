@@ -8,7 +8,7 @@ Public Class FatturePASuMySql
     ' A line of 100.00 at 22% with a discount (SC) of 10.00 on it: the views refreshed (AGGIORNA),
     ' the XML's summary holds the discounted 90.00 and its tax 19.80.
     <Test>
-    Public Sub ZFatturePAScontoDiLineaNelRiepilogo()
+    Public Sub zFatturePAScontoDiLineaNelRiepilogo()
         Dim messaggi As New List(Of String)
         Dim principale As Standard.Principale = Accedi(messaggi)
         Dim xml As String
@@ -33,7 +33,7 @@ Public Class FatturePASuMySql
     ' A document of one line saved (SALVA DOCUMENTO, answered Yes), then double clicked in the list of
     ' saved documents: it loads back, its XML view the one saved.
     <Test>
-    Public Sub ZFatturePADocumentoSalvatoSiRicarica()
+    Public Sub zFatturePADocumentoSalvatoSiRicarica()
         Dim messaggi As New List(Of String)
         Dim principale As Standard.Principale = Accedi(messaggi)
         Dim salvato, caricato As String
