@@ -6,7 +6,7 @@ Public Class AnagraficaFornitori
     ''' AggiornaFornitori runs before riempilista so suppliers added from Upgrade.mdb show up in the
     ''' first listing.
     ''' </summary>
-    Private Sub AnagraficaClienti_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub AnagraficaFornitori_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         DataGridView1.Columns(0).Visible = False
         AggiornaFornitori()
         TextBox1.Focus()

@@ -300,7 +300,7 @@ Partial Public Class AnagraficaOculista
         fbig.Dispose()
     End Sub
 
-    Private Sub AnagraficaClienti_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
+    Private Sub AnagraficaOculista_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
         TipoRicerca()
 
         If Principale.TextBoxREanagrafica.Text.Replace(" ", "") = "" Then

@@ -36,13 +36,13 @@ Partial Public Class AnagraficaOculista
   Friend WithEvents RadioButton17 As System.Windows.Forms.RadioButton
   Friend WithEvents RadioButton20 As System.Windows.Forms.RadioButton
 
-  Private Sub AnagraficaClienti_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+  Private Sub AnagraficaOculista_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
     If AperturaCliente = 0 Then
       Principale.Audio("Close")
     End If
   End Sub
 
-  Private Sub AnagraficaClienti_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
+  Private Sub AnagraficaOculista_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
     Principale.Audio("Open")
     TextBox1.Focus()
   End Sub

@@ -120,7 +120,7 @@ Public Class CaclocaCodFisc
         End If
     End Sub
 
-    Private Sub FormCF_genera_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub CaclocaCodFisc_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         riempicombo()
     End Sub
 

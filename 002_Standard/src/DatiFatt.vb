@@ -10,7 +10,7 @@ Public Class DatiFatt
     Dim objDataView As DataView
     Dim objCurrencyManager As CurrencyManager
     Dim LOGO As String
-    Private Sub DatiRivenditore_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
+    Private Sub DatiFatt_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
         ' Items must be added before riempicampi runs, or the stored REA state cannot be selected.
         ComboBox1.Items.Add("LS")
         ComboBox1.Items.Add("LN")

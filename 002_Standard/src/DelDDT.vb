@@ -49,7 +49,7 @@ Partial Public Class DelDDT
     Friend WithEvents Label36 As System.Windows.Forms.Label
     Friend WithEvents ComboBox10 As System.Windows.Forms.ComboBox
 
-    Private Sub InsFattura_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub DelDDT_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         On Error GoTo Errore
         ' Four rows, one per VAT bracket, in the order Esente, 4%, 10%, 20%. Code that reads rows
         ' by index relies on this order.

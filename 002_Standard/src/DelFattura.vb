@@ -49,7 +49,7 @@ Partial Public Class DelFattura
         End If
     End Sub
 
-    Private Sub InsFattura_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub DelFattura_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' The VAT summary grid has one row per configured rate, in the same order as IVA1 to IVA4.
         ' Amounts use the comma decimal format, as in "0,00".
         DataGridView2.Rows.Add(4)

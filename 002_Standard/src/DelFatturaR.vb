@@ -33,7 +33,7 @@ Partial Public Class DelFatturaR
     ''' Builds the VAT summary grid, fills every list from the database, then adapts the layout to
     ''' the Plus module.
     ''' </summary>
-    Private Sub InsFattura_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
+    Private Sub DelFatturaR_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
         'Riempimento DataGridView
         DataGridView2.Rows.Add(4)
         For i = 0 To 3 Step +1

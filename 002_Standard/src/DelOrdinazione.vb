@@ -44,7 +44,7 @@ Partial Public Class DelOrdinazione
     Friend WithEvents TextBox15 As System.Windows.Forms.TextBox
     Friend WithEvents DataGridView2 As System.Windows.Forms.DataGridView
 
-    Private Sub InsFattura_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub DelOrdinazione_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         DataGridView2.Rows.Add(4)
         Dim I As Integer
         For I = 0 To 3

@@ -21,7 +21,7 @@ Partial Public Class DelPreventivo
     Friend WithEvents PrintDocument1 As System.Drawing.Printing.PrintDocument
     Friend WithEvents PrintDialog1 As System.Windows.Forms.PrintDialog
 
-    Private Sub InsFattura_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
+    Private Sub DelPreventivo_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
 
         ' There is one row per VAT rate, and rows 0 to 3 match IVA1 to IVA4 of the main form.
         ' Amounts use a comma as the decimal separator.

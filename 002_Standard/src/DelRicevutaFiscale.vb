@@ -26,7 +26,7 @@ Partial Public Class DelRicevutaFiscale
     ''' fill methods run. Each fill method opens the connection itself if it is closed, so their
     ''' relative order is free.
     ''' </summary>
-    Private Sub InsFattura_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub DelRicevutaFiscale_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' One row per rate, in the order IVA1 to IVA4. Row i here, item i of ComboBox3 and
         ' FIVA(i+1) all refer to the same rate.
         DataGridView2.Rows.Add(4)

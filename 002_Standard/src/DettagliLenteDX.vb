@@ -787,7 +787,7 @@ err_handler:
     ''' IDLente must be set before caricalente runs. Shown fires once per form instance, so
     ''' ComboBox1 is filled only once.
     ''' </summary>
-    Private Sub DettagliLenteDS_Shown(sender As Object, e As EventArgs) Handles MyBase.Shown
+    Private Sub DettagliLenteDX_Shown(sender As Object, e As EventArgs) Handles MyBase.Shown
         IDLente = SchedaCliente.TextBox47.Text
         caricacliente()
         caricamontatura()

@@ -7,7 +7,7 @@ Public Class GestMisura
     Dim objConnection As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;" & _
  "Data Source=" & Principale.TextBox5.Text & ";" & "Persist Security Info=False")
 
-    Private Sub GestTipologia_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub GestMisura_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         DataGridView1.Rows.Clear()
         riempi()
     End Sub

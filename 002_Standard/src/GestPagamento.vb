@@ -7,7 +7,7 @@ Public Class GestPagamento
     Dim objConnection As OleDbConnection = New OleDbConnection(("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" _
                 & (Principale.TextBox5.Text & ";Persist Security Info=False")))
 
-    Private Sub GestTipologia_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
+    Private Sub GestPagamento_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
         DataGridView1.Rows.Clear()
         riempi()
     End Sub

@@ -30,7 +30,7 @@ Partial Public Class InsDDT
     Friend WithEvents Label35 As System.Windows.Forms.Label
     Friend WithEvents ComboBox7 As System.Windows.Forms.ComboBox
 
-    Private Sub InsFattura_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub InsDDT_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         On Error GoTo Kill
 

@@ -28,7 +28,7 @@ Partial Public Class InsOrdinazione
 
     End Sub
 
-    Private Sub InsFattura_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
+    Private Sub InsOrdinazione_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
         controlloDS()
     End Sub
 

@@ -34,7 +34,7 @@ Partial Public Class InsOrdinazione
     Friend WithEvents NumericUpDown1 As System.Windows.Forms.NumericUpDown
     Friend WithEvents Label31 As System.Windows.Forms.Label
 
-    Private Sub InsFattura_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub InsOrdinazione_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         On Error GoTo errorHandler
         'Aggiungi dati nella pagina di pagamento e riepilogo
         DataGridView2.Rows.Add(4)

@@ -357,7 +357,7 @@ Error_Handler:
         End If
     End Function
 
-    Private Sub InsFattura_Shown(sender As Object, e As EventArgs) Handles Me.Shown
+    Private Sub InsPreventivo_Shown(sender As Object, e As EventArgs) Handles Me.Shown
         controlloDS()
     End Sub
 

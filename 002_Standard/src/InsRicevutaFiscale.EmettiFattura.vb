@@ -420,7 +420,7 @@ errorHandler:
 
     End Sub
 
-    Private Sub InsFattura_Shown(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Shown
+    Private Sub InsRicevutaFiscale_Shown(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Shown
         controlloDS()
         RiempiTipoDiSpesa()
     End Sub

@@ -36,7 +36,7 @@ Partial Public Class InsRicevutaFiscale
     ''' have no handler of their own, so an error in them jumps to L0 here and skips every step
     ''' after it.
     ''' </summary>
-    Private Sub InsFattura_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub InsRicevutaFiscale_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         On Error GoTo L0
 
         ' Rows 0-3 map in order to IVA1-IVA4, the same order riempiiva uses for ComboBox3. Amounts

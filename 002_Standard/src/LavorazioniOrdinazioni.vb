@@ -8,7 +8,7 @@ Public Class LavorazioniOrdinazioni
     Private objConnection As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Principale.TextBox5.Text & ";Persist Security Info=False")
     Dim IDCliente As Integer
 
-    Private Sub CondizioniVendita_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub LavorazioniOrdinazioni_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ' The customer ID and names come from SchedaCliente, which must be filled before this
         ' form loads. Non-numeric ID text raises an error here.
         IDCliente = Int(SchedaCliente.TextBox35.Text)

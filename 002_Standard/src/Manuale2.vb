@@ -17,7 +17,7 @@ Public Class Manuale2
     Dim PercorsoManuale As String = Principale.TextBox5.Text.Substring(0, Principale.TextBox5.Text.LastIndexOf("\")) & "\Manuale\"
     Public WithEvents TCP00 As New WebClient
 
-    Private Sub Manuale_Load(sender As Object, e As EventArgs) Handles Me.Load
+    Private Sub Manuale2_Load(sender As Object, e As EventArgs) Handles Me.Load
         'Verifico la presenza della Directory Manuale
         If Not Directory.Exists(PercorsoManuale) Then
             ' The download steps save files into this folder, so it has to exist before any topic
@@ -26,7 +26,7 @@ Public Class Manuale2
         End If
     End Sub
 
-    Private Sub Manuale_Shown(sender As Object, e As EventArgs) Handles Me.Shown
+    Private Sub Manuale2_Shown(sender As Object, e As EventArgs) Handles Me.Shown
         Dim Trovati() As TreeNode = TreeView1.Nodes.Find("Nodo2", True)
         If Trovati.Length > 0 Then TreeView1.SelectedNode = Trovati(0)
     End Sub

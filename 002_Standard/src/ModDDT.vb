@@ -40,7 +40,7 @@ Partial Public Class ModDDT
     ''' of this routine. An error raised directly here jumps to error1 and skips every remaining
     ''' step.
     ''' </summary>
-    Private Sub InsFattura_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub ModDDT_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         On Error GoTo error1
 
         Dim i As Integer

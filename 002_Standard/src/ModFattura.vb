@@ -70,7 +70,7 @@ Partial Public Class ModFattura
     ''' The order matters: riempicombonumerazione must run before riempicombofatture, because the
     ''' invoice years are filtered on ComboBox10.Text, which is the blank series " " at that point.
     ''' </summary>
-    Private Sub InsFattura_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub ModFattura_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' On any error the remaining steps are skipped and control jumps to errGestione, so later
         ' combos and text boxes may stay unfilled.
         On Error GoTo errGestione

@@ -36,7 +36,7 @@ Partial Public Class ModFatturaR
     Friend WithEvents Column8 As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents Column16 As System.Windows.Forms.DataGridViewTextBoxColumn
 
-    Private Sub InsFattura_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub ModFatturaR_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' On failure the handler logs the error and Resume Next continues at the statement after
         ' the one that failed. A single failing list fill therefore does not stop the rest of the
         ' setup.

@@ -29,7 +29,7 @@ Partial Public Class ModPreventivo
     Friend WithEvents Column16 As System.Windows.Forms.DataGridViewTextBoxColumn
 
 
-    Private Sub InsFattura_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub ModPreventivo_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         ' Fillers with their own handler report their error and return, so loading goes on. Errors
         ' from fillers without one, such as riempiartiva and riempiiva, land here and end the
@@ -156,7 +156,7 @@ errore:
     End Function
 
     ''' <summary>
-    ''' Has no error handler of its own, so a failure here jumps to the handler in InsFattura_Load
+    ''' Has no error handler of its own, so a failure here jumps to the handler in ModPreventivo_Load
     ''' and skips riempicombofatture and the default text values that follow.
     ''' </summary>
     Private Sub riempiartiva()

@@ -43,7 +43,7 @@ Partial Public Class ModRicevutaFiscale
     Private objConnection As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Principale.TextBox5.Text & ";Persist Security Info=False")
     Dim FIVA1 As Integer, FIVA2 As Integer, FIVA3 As Integer, FIVA4 As Integer
 
-    Private Sub InsFattura_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub ModRicevutaFiscale_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Any runtime error jumps to A and skips every later step, so the fills, defaults and
         ' title set after the failing call stay unset.
         On Error GoTo A

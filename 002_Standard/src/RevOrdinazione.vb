@@ -56,7 +56,7 @@ Partial Public Class RevOrdinazione
     ''' riempianni trap their own errors, so a failure inside them does not stop the remaining
     ''' steps.
     ''' </summary>
-    Private Sub InsFattura_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub RevOrdinazione_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         On Error GoTo errore
         ' Four rows, indexes 0 to 3, one per VAT rate: row i shows the rate from
         ' Principale.IVA(i+1).

@@ -99,7 +99,7 @@ errorHandler:       'ERROR HANDLER
     ''' <summary>
     ''' The form opens on today's appointments, with the missed deadlines and the filter's fields.
     ''' </summary>
-    Private Sub Scadenzario_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
+    Private Sub ScadenzarioG_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
         riempicomboclienti()
         riempicombofiltro()
         scadenzesaltate()

@@ -23,7 +23,7 @@ Public Class ScriviMailM
         StatoInternet = ret
     End Sub
 
-    Private Sub ScriviMail_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub ScriviMailM_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         riempicampimittente()
         ' Index 1 is "Normale", the default priority.
         ComboBox1.SelectedIndex = 1

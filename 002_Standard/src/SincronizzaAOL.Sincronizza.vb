@@ -9,11 +9,11 @@ Partial Public Class SincronizzaAOL
     Inherits System.Windows.Forms.Form
 
 
-    Private Sub SincronizzaROL_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub SincronizzaAOL_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
     End Sub
 
-    Private Sub SincronizzaROL_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
+    Private Sub SincronizzaAOL_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
 
     End Sub
 

@@ -30,7 +30,7 @@ Public Class SpostaMerce
     Dim objConnectionbis As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Principale.TextBox5.Text & ";Persist Security Info=False")
     Dim objConnectionbis2 As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Principale.TextBox5.Text & ";Persist Security Info=False")
 
-    Private Sub ScaricoMerce_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub SpostaMerce_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
     End Sub
 

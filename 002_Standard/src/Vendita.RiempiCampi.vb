@@ -387,7 +387,7 @@ Partial Public Class Vendita
         End If
     End Sub
 
-    Private Sub ScaricoMerce_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
+    Private Sub Vendita_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
         riempicombomagazzini()
         controllo2_0()
         AssegnaDatiMerce()

@@ -76,7 +76,7 @@ Partial Public Class Vendita
     End Sub
 
 
-    Private Sub ScaricoMerce_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub Vendita_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         ControllaROL()
 
         ' Only the exact text "Amministratore" shows the administrator fields. Any other value,

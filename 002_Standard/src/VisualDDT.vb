@@ -38,7 +38,7 @@ Partial Public Class VisualDDT
     Friend WithEvents Label37 As System.Windows.Forms.Label
     Friend WithEvents ComboBox11 As System.Windows.Forms.ComboBox
 
-    Private Sub InsFattura_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
+    Private Sub VisualDDT_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
         ' Any error jumps to Errore and skips the remaining steps, so later fields keep their
         ' designer values.
         On Error GoTo Errore

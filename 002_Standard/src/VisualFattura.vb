@@ -42,7 +42,7 @@ Partial Class VisualFattura
     Friend WithEvents Button2 As System.Windows.Forms.Button
     Friend WithEvents TextBox172 As System.Windows.Forms.TextBox
 
-    Private Sub InsFattura_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub VisualFattura_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Any runtime error jumps to errore, so the load steps after the failing one are skipped
         ' and the form still opens.
         On Error GoTo errore

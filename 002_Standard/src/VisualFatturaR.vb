@@ -49,7 +49,7 @@ Partial Public Class VisualFatturaR
     ''' Errors here and in riempiartiva, which has no handler of its own, jump to errLoad, so one
     ''' failing step skips all the steps after it.
     ''' </summary>
-    Private Sub InsFattura_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub VisualFatturaR_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         On Error GoTo errLoad
         ' Adds four rows, one per shop rate, so this assumes the grid starts empty; rows 0 to 3
         ' map to Principale.IVA1 to IVA4.

@@ -47,7 +47,7 @@ Partial Public Class VisualOrdinazione
     ''' Any runtime error below jumps to ErrorHandler. A normal run also falls through to that
     ''' label, where Err.Number is 0, so nothing is shown or logged.
     ''' </summary>
-    Private Sub InsFattura_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub VisualOrdinazione_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         On Error GoTo ErrorHandler
         ' Four rows, one per shop VAT rate. Row i takes the rate from Principale.IVA(i+1), so the
         ' row count and the 0 To 3 loop must stay in step.

@@ -44,7 +44,7 @@ Partial Public Class VisualPreventivo
     Dim ARTIVA As Object
     Dim FIVA1, FIVA2, FIVA3, FIVA4 As Integer
 #Region "Subs"
-    Private Sub InsFattura_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub VisualPreventivo_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Any error jumps to err_sub, and the remaining setup steps are skipped. The user sees a
         ' message, and one line is appended to Error.log in the application's startup folder.
         On Error GoTo err_sub

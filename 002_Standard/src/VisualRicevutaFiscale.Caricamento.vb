@@ -20,7 +20,7 @@ Partial Public Class VisualRicevutaFiscale
     'Dichiarazione Connessione Database
     'Dichiarazione Variabili Globali del Form
 
-    Private Sub InsFattura_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub VisualRicevutaFiscale_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         On Error GoTo E_Handler
 
         'Caricamento Righe Griglia IVA

@@ -5,7 +5,7 @@ Public Class zAnagraficaClienti
     Private objConnection As New MySqlConnection("Data Source=" & Principale.TextBoxiIndirizzo.Text & ";Database=" & Principale.TextBoxiDatabase.Text & ";User=" & Principale.TextBoxiUser.Text & ";Password=" & Principale.TextBoxiPassword.Text & ";Connect Timeout=30;")
     Private objConnection2 As New MySqlConnection("Data Source=" & Principale.TextBoxiIndirizzo.Text & ";Database=" & Principale.TextBoxiDatabase.Text & ";User=" & Principale.TextBoxiUser.Text & ";Password=" & Principale.TextBoxiPassword.Text & ";Connect Timeout=30;")
 
-    Private Sub AnagraficaClienti_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub zAnagraficaClienti_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         If Principale.TextBox1.Text = "Amministratore" Then
             Button6.Visible = True
             GroupBox1.Visible = True
@@ -755,7 +755,7 @@ L0:
         fCorpoT.Dispose()
     End Sub
 
-    Private Sub AnagraficaClienti_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
+    Private Sub zAnagraficaClienti_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
         TipoRicerca()
         riempilista()
         ControlloModuloSMS()

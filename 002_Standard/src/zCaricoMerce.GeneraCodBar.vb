@@ -198,7 +198,7 @@ Partial Public Class zCaricoMerce
     ''' Order matters: captions from Table04 come first, then a barcode from the price-list grid
     ''' when the form was not opened from the menu, then the VAT list.
     ''' </summary>
-    Private Sub CaricoMerce_Shown(sender As Object, e As EventArgs) Handles Me.Shown
+    Private Sub zCaricoMerce_Shown(sender As Object, e As EventArgs) Handles Me.Shown
         controllo2_0()
         ' When the main window title contains "Ottica", the Table04 captions are not loaded and
         ' the category in TextBox12 sets the labels instead.

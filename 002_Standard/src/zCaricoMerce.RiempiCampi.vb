@@ -334,7 +334,7 @@ Label1:
         End If
     End Sub
 
-    Private Sub CaricoMerce_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub zCaricoMerce_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         ' ControllaROL runs before the lists are loaded and sets ModuloROL for the form.
         ControllaROL()

@@ -16,7 +16,7 @@ Public Class zDatiFatt
     ''' </summary>
     Dim LOGO As String
 
-    Private Sub DatiRivenditore_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub zDatiFatt_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Save starts disabled. Filling the fields in riempicampi fires the TextChanged handlers,
         ' which enable it once every required field has text.
         Button1.Enabled = False

@@ -40,7 +40,7 @@ Partial Public Class zDelDDT
     Dim objConnection As New MySqlConnection("Data Source=" & Principale.TextBoxiIndirizzo.Text & ";Database=" & Principale.TextBoxiDatabase.Text & ";User=" & Principale.TextBoxiUser.Text & ";Password=" & Principale.TextBoxiPassword.Text & ";Connect Timeout=30;")
     Dim CLIENTE() As Integer
 
-    Private Sub InsFattura_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub zDelDDT_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         On Error GoTo ErrorHandler
         Dim x As Integer
         ' The four rows are the VAT brackets in a fixed order: index 0 is exempt, then 4%, 10% and

@@ -39,14 +39,14 @@ Partial Public Class zDelFattura
     Friend WithEvents PrintDocument2 As System.Drawing.Printing.PrintDocument
     Friend WithEvents PrintDialog1 As System.Windows.Forms.PrintDialog
 
-    Private Sub DelFattura_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub zDelFattura_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' Online invoices are unlocked only when TextBoxFOL is non-zero and neither zModFattura
         ' nor zInsFattura is visible, so closing this form does not release locks while one of
         ' those forms is still open.
         If Principale.TextBoxFOL.Text <> 0 AndAlso (zModFattura.Visible = False And zInsFattura.Visible = False) Then SbloccaFattureOnline()
     End Sub
 
-    Private Sub InsFattura_Load(sender As Object, e As System.EventArgs) Handles MyBase.Load
+    Private Sub zDelFattura_Load(sender As Object, e As System.EventArgs) Handles MyBase.Load
         ' There is one row per VAT rate IVA1 to IVA4. The amount columns start at "0,00" in the
         ' comma-decimal format the other fields use.
         DataGridView2.Rows.Add(4)

@@ -28,7 +28,7 @@ Partial Public Class zDelFatturaR
     Friend WithEvents PictureBox6 As System.Windows.Forms.PictureBox
     Friend WithEvents PictureBox5 As System.Windows.Forms.PictureBox
 
-    Private Sub InsFattura_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub zDelFatturaR_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         ' One row per VAT rate, in the same order as IVA1 to IVA4 on the main form. The amounts
         ' start at "0,00" in the comma decimal format used by the other fields.

@@ -102,7 +102,7 @@ gestioneerrore:
         End If
     End Sub
 
-    Private Sub ModMagazzino_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub zDelMagazzino_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         riempicombomagazzini()
     End Sub
     Private Sub riempicombomagazzini()

@@ -54,7 +54,7 @@ Partial Public Class zDelOrdinazione
     ''' Sets every total to zero before the lists are filled, so the grids and boxes never show
     ''' blank cells.
     ''' </summary>
-    Private Sub InsFattura_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub zDelOrdinazione_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim I As Integer
         ' Adds one row per VAT rate, in the order IVA1 to IVA4. The Select Case below depends on
         ' this row order.

@@ -23,7 +23,7 @@ Partial Public Class zDelPreventivo
     Friend WithEvents Column7 As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents Column8 As System.Windows.Forms.DataGridViewTextBoxColumn
 
-    Private Sub InsFattura_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub zDelPreventivo_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         ' Rows 0 to 3 match the four VAT rates IVA1 to IVA4 in that order, each starting from
         ' "0,00" with a comma as the decimal separator.

@@ -46,7 +46,7 @@ Partial Public Class zDelRicevutaFiscale
     Dim FIVA3 As Integer 'Iva 3
     Dim FIVA4 As Integer 'Iva 4
 
-    Private Sub InsFattura_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub zDelRicevutaFiscale_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' *************************************************
         '  PULISCO E CARICO LA TABELLA DELLE % e TOT.
         ' *************************************************

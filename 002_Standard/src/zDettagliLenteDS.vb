@@ -18,7 +18,7 @@ Public Class zDettagliLenteDS
     ''' <summary>
     ''' IDLente must be set before caricalente, which queries by it, and salva uses the same value.
     ''' </summary>
-    Private Sub DettagliLenteDX_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub zDettagliLenteDS_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         IDLente = zSchedaCliente.TextBox48.Text
         caricacliente()
         caricamontatura()

@@ -12,7 +12,7 @@ Public Class zDettagliLenteDX
 
     Private IDLente
     Private ID
-    Private Sub DettagliLenteDX_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub zDettagliLenteDX_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' zSchedaCliente must already hold the selected record, because the lens key and the
         ' customer and frame fields are copied from its default instance.
         IDLente = zSchedaCliente.TextBox47.Text

@@ -15,7 +15,7 @@ Public Class zDettagliMontatura
     ''' Frame and client fields are copied from zSchedaCliente first. caricadati then fills only the
     ''' sheet's own fields.
     ''' </summary>
-    Private Sub DettagliMontatura_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
+    Private Sub zDettagliMontatura_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
         GroupBox1.ForeColor = Color.Black
         GroupBox2.ForeColor = Color.Black
         GroupBox3.ForeColor = Color.Black

@@ -67,7 +67,7 @@ Partial Public Class zFatturePA
 
     End Sub
 
-    Private Sub FatturePA_Shown(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Shown
+    Private Sub zFatturePA_Shown(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Shown
         RiempiGrigliaDocumenti()
         RiempiComboIDPaese()
         ComboBox4.Items.Add("SU")

@@ -60,7 +60,7 @@ Public Class zGestioneOfferte
         End If
     End Sub
 
-    Private Sub GestioneOfferte_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub zGestioneOfferte_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' CreateDirectory also creates the missing parent folders. The offer images are copied
         ' into this folder on save and edit.
         If System.IO.Directory.Exists(Principale.PercorsoDati + "\Img\Volantini") = False Then
@@ -115,7 +115,7 @@ Public Class zGestioneOfferte
     ''' The offer list is reloaded each time the form is shown, and again after every save, edit and
     ''' delete.
     ''' </summary>
-    Private Sub GestioneOfferte_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
+    Private Sub zGestioneOfferte_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
         Call RiempiListaOfferte()
     End Sub
 

@@ -481,7 +481,7 @@ errore:
 
     End Sub
 
-    Private Sub InsFattura_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
+    Private Sub zInsDDT_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
         controlloDS()
     End Sub
 

@@ -40,7 +40,7 @@ Partial Public Class zInsDDT
     Dim objConnection As New MySqlConnection("Data Source=" & Principale.TextBoxiIndirizzo.Text & ";Database=" & Principale.TextBoxiDatabase.Text & ";User=" & Principale.TextBoxiUser.Text & ";Password=" & Principale.TextBoxiPassword.Text & ";Connect Timeout=30;")
     Dim CLIENTE() As Integer
 
-    Private Sub InsFattura_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub zInsDDT_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ' Each fill method has its own error handler, so a failure inside one is reported there
         ' and loading continues with the next step.
         On Error GoTo ErrorHandler

@@ -89,7 +89,7 @@ Partial Public Class zInsFattura
 
 
         ' MarchioCE is stored as the text "SI" or "NO". This is the same value that
-        ' InsFattura_Shown checks on Principale.TextBoxMarchioCE.
+        ' zInsFattura_Shown checks on Principale.TextBoxMarchioCE.
         STerzemano = "NO"
         If CheckBox4.Checked = True Then
             STerzemano = "SI"
@@ -536,7 +536,7 @@ Errore:
 
     End Sub
 
-    Private Sub InsFattura_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Shown
+    Private Sub zInsFattura_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Shown
 
         controlloDS()
 

@@ -39,7 +39,7 @@ Partial Public Class zInsFattura
     Friend WithEvents PrintDocument1 As System.Drawing.Printing.PrintDocument
     Friend WithEvents Button12 As System.Windows.Forms.Button
 
-    Private Sub InsFattura_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub zInsFattura_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         '''''BLOCCO RECORD TABELLA FAOL PER FATTURA ONLINE
         If Principale.TextBoxFOL.Text <> 0 Then
             ' The modify and delete invoice forms may still be working on the locked online
@@ -51,7 +51,7 @@ Partial Public Class zInsFattura
         '''''''''''''''''''''''''''''''''''''''''''''''''''
     End Sub
 
-    Private Sub InsFattura_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
+    Private Sub zInsFattura_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
 
         On Error GoTo Error_Handler
 

@@ -106,7 +106,7 @@ Partial Public Class zInsOrdinazione
 
     End Sub
 
-    Private Sub InsFattura_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
+    Private Sub zInsOrdinazione_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
         ' Runs after the form is first displayed rather than on Load.
         controlloDS()
 

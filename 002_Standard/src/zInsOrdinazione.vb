@@ -28,7 +28,7 @@ Partial Public Class zInsOrdinazione
     Friend WithEvents Label31 As System.Windows.Forms.Label
     Friend WithEvents NumericUpDown1 As System.Windows.Forms.NumericUpDown
 
-    Private Sub InsFattura_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub zInsOrdinazione_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         ' Execution also falls into MyEH on success, so the handler acts only when Err.Number is
         ' non-zero. Errors raised inside the called fillers without their own handler, such as

@@ -376,7 +376,7 @@ L0:     If Err.Number <> 0 Then
 
     End Sub
 
-    Private Sub InsFattura_Shown(sender As System.Object, e As System.EventArgs) Handles Me.Shown
+    Private Sub zInsPreventivo_Shown(sender As System.Object, e As System.EventArgs) Handles Me.Shown
         controlloDS()
     End Sub
 

@@ -49,7 +49,7 @@ Partial Public Class zInsPreventivo
     ''' the fill routines that have no handler of their own, jumps to ErrorHandler, and the steps
     ''' after the failing one are skipped.
     ''' </summary>
-    Private Sub InsFattura_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub zInsPreventivo_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         On Error GoTo ErrorHandler
         ' Four VAT rows, one per rate IVA1 to IVA4 on Principale, in that order. Amounts are text
         ' with a comma decimal, so they start as "0,00".

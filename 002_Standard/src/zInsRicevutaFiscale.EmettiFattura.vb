@@ -432,7 +432,7 @@ erroreemettifattura:
 
     End Sub
 
-    Private Sub InsFattura_Shown(sender As Object, e As EventArgs) Handles MyBase.Shown
+    Private Sub zInsRicevutaFiscale_Shown(sender As Object, e As EventArgs) Handles MyBase.Shown
         controlloDS()
     End Sub
 

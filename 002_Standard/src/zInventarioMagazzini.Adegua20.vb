@@ -117,7 +117,7 @@ Partial Public Class zInventarioMagazzini
 
     End Sub
 
-    Private Sub InventarioMagazzini_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
+    Private Sub zInventarioMagazzini_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
         riempicombomagazzini()
         ' The marker must be read before the buttons are chosen. Button4 (upgrade) shows in 1.0
         ' mode and Button3 (downgrade) in 2.0 mode.

@@ -9,7 +9,7 @@ Public Class zLavorazioniOrdinazioni
     Private objConnection As New MySql.Data.MySqlClient.MySqlConnection("Data Source=" & Principale.TextBoxiIndirizzo.Text & ";Database=" & Principale.TextBoxiDatabase.Text & ";User=" & Principale.TextBoxiUser.Text & ";Password=" & Principale.TextBoxiPassword.Text & ";Connect Timeout=30;")
     Dim IDCliente As Integer
 
-    Private Sub CondizioniVendita_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub zLavorazioniOrdinazioni_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ' The customer ID and names come from zSchedaCliente, which must be filled before this
         ' form loads. Non-numeric ID text raises an error here.
         IDCliente = Int(zSchedaCliente.TextBox35.Text)

@@ -122,7 +122,7 @@ Public Class zLettere
     End Sub
 
 
-    Private Sub Lettere_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub zLettere_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         TextBox1.Text = zSchedaCliente.TextBox35.Text
         IDCliente = TextBox1.Text
     End Sub
@@ -317,7 +317,7 @@ errore:
     End Sub
 
 #End Region
-    Private Sub Lettere_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
+    Private Sub zLettere_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
         Call controlloDS()
         If Not Me.IsDisposed Then Call RiempiDestinatario()
 

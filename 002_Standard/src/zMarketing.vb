@@ -40,7 +40,7 @@ Partial Public Class zMarketing
     ''' </summary>
     Dim objConnection As New MySqlConnection("Data Source=" & Principale.TextBoxiIndirizzo.Text & ";Database=" & Principale.TextBoxiDatabase.Text & ";User=" & Principale.TextBoxiUser.Text & ";Password=" & Principale.TextBoxiPassword.Text & ";Connect Timeout=30;")
 
-    Private Sub Marketing_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub zMarketing_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
         riempiCombo()
 
@@ -50,7 +50,7 @@ Partial Public Class zMarketing
     ''' Load has already run riempiCombo, so ComboBox1.Text is set before SituazioneMerce3 reads it
     ''' below.
     ''' </summary>
-    Private Sub Marketing_Shown(sender As Object, e As EventArgs) Handles Me.Shown
+    Private Sub zMarketing_Shown(sender As Object, e As EventArgs) Handles Me.Shown
 
         SituazioneAnagrafica()
 

@@ -38,7 +38,7 @@ Partial Public Class zModDDT
     Friend WithEvents PrintDocument1 As System.Drawing.Printing.PrintDocument            'PrintDocument - Object Which Actually Sends the File to Printer
     Friend WithEvents PrintDialog1 As System.Windows.Forms.PrintDialog                   'PrintDialog to get the Printer Settings
 
-    Private Sub InsFattura_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub zModDDT_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         On Error GoTo vbErrorHandler
         Dim i As Integer
 

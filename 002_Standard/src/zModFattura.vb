@@ -53,7 +53,7 @@ Partial Public Class zModFattura
     ''' Online invoices are unlocked only when TextBoxFOL is non-zero and neither zInsFattura nor
     ''' zDelFattura is visible.
     ''' </summary>
-    Private Sub ModFattura_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub zModFattura_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         If Principale.TextBoxFOL.Text <> 0 Then
             If zInsFattura.Visible = False And zDelFattura.Visible = False Then
                 SbloccaFattureOnline()
@@ -65,7 +65,7 @@ Partial Public Class zModFattura
     ''' Rows 0 to 3 of DataGridView2 hold one VAT rate each, taken in order from IVA1 to IVA4 on
     ''' Principale. Their amount cells start at "0,00", which uses a comma as the decimal separator.
     ''' </summary>
-    Private Sub InsFattura_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub zModFattura_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         'Inizializzazione della Griglia
         On Error GoTo errorHandler
         DataGridView2.Rows.Add(4)

@@ -43,7 +43,7 @@ Partial Public Class zModFatturaR
     ''' riempicombonumerazione) jumps to errore, so every later step is skipped. Helpers with their
     ''' own handler log the error and return, and loading goes on.
     ''' </summary>
-    Private Sub InsFattura_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub zModFatturaR_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         On Error GoTo errore
 
         ' One row per VAT rate. Row k shows Principale.IVA(k+1), in the same order riempiiva puts

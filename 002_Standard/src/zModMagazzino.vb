@@ -112,7 +112,7 @@ ErrorHandler:
 
     End Sub
 
-    Private Sub ModMagazzino_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub zModMagazzino_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Call riempicombomagazzini()
     End Sub
 

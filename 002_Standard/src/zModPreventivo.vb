@@ -33,7 +33,7 @@ Partial Public Class zModPreventivo
     Friend WithEvents PrintDocument1 As System.Drawing.Printing.PrintDocument
     Friend WithEvents PrintDialog1 As System.Windows.Forms.PrintDialog
 
-    Private Sub InsFattura_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub zModPreventivo_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Execution always reaches errLabel, even on success, so the Err.Number check there
         ' decides whether anything is reported. An error in riempiiva or riempiartiva, which have
         ' no handler of their own, jumps here too and skips the rest of the setup.

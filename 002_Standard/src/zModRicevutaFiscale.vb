@@ -28,7 +28,7 @@ Partial Public Class zModRicevutaFiscale
     ''' Runs when the form first opens. Because of On Error GoTo L0, any failure skips every
     ''' remaining step of the load and goes straight to the error report at L0.
     ''' </summary>
-    Private Sub InsFattura_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub zModRicevutaFiscale_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         On Error GoTo L0
         ' Adds four summary rows, one per VAT rate. Row p takes rate IVA(p+1) from Principale, so
         ' row 0 is IVA1 and row 3 is IVA4.

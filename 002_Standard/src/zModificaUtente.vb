@@ -7,7 +7,7 @@ Public Class zModificaUtente
     Dim objConnection As New MySqlConnection("Data Source=" & Principale.TextBoxiIndirizzo.Text & ";Database=" & Principale.TextBoxiDatabase.Text & ";User=" & Principale.TextBoxiUser.Text & ";Password=" & Principale.TextBoxiPassword.Text & ";Connect Timeout=30;")
 
 
-    Private Sub ModificaUtente_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub zModificaUtente_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         On Error GoTo ErrorForm
         Call riempicombobox()
         TextBox8.Text = "Inserire i campi obbligatori contrassegnati(*)"

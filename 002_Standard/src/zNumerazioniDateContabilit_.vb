@@ -20,11 +20,11 @@ Public Class zNumerazioniDateContabilità
     Dim ClienteDocumento As String = ""
 
     Dim MeseM As String = "" : Dim AnnoM As String = "" : Dim GiornoM As String = "" : Dim NumeroM As String = "" : Dim NumerazioneM As String = "" : Dim IDM As Integer = 0
-    Private Sub NumerazioniDateContabilità_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub zNumerazioniDateContabilità_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
     End Sub
 
-    Private Sub NumerazioniDateContabilità_Shown(sender As Object, e As EventArgs) Handles MyBase.Shown
+    Private Sub zNumerazioniDateContabilità_Shown(sender As Object, e As EventArgs) Handles MyBase.Shown
         controllomoduloPLUS()
         riempicombonumerazione()
         ' NumericUpDown1 accepts only 1000 to 3000, so the current year must fall in that range.

@@ -19,7 +19,7 @@ Public Class zPrimaNota
     Private NumPagine As Integer
     Private RIGHEfatte As Integer = 0
 
-    Private Sub PrimaNota_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub zPrimaNota_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
     End Sub
 
@@ -37,7 +37,7 @@ Public Class zPrimaNota
     End Sub
 
 
-    Private Sub PrimaNota_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Shown
+    Private Sub zPrimaNota_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Shown
         'imposto la data iniziale al primo di questo mese
         DateTimePicker1.Value = "01/" & Date.Today.Month & "/" & Date.Today.Year
 

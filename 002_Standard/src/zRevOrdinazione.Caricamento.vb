@@ -4,7 +4,7 @@ Imports System.IO
 Partial Public Class zRevOrdinazione
     Inherits System.Windows.Forms.Form
 
-    Private Sub InsFattura_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub zRevOrdinazione_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Any error raised in this method or in a filler without its own handler jumps straight to
         ' Errore_Handler. The remaining fillers and text defaults after the failing step are then
         ' skipped.

@@ -26,7 +26,7 @@ New MySqlConnection("Data Source=" & Principale.TextBoxiIndirizzo.Text & _
     Dim objDataView As System.Data.DataView
     Dim objCurrencyManager As CurrencyManager
 
-    Private Sub RiattivaUtente_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub zRiattivaUtente_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
 
         riempilista()
 

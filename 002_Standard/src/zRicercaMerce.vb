@@ -27,7 +27,7 @@ Public Class zRicercaMerce
     Private VARX As Integer = 0
     Private controlloDUE_ZERO As Integer = 0
 
-    Private Sub RicercaMerce_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub zRicercaMerce_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         RadioButton1.Checked = True
         riempicombo()
         riempicombo2()
@@ -539,7 +539,7 @@ L0:
         End If
 
     End Sub
-    Private Sub RicercaMerce_Shown(sender As System.Object, e As System.EventArgs) Handles MyBase.Shown
+    Private Sub zRicercaMerce_Shown(sender As System.Object, e As System.EventArgs) Handles MyBase.Shown
         ' Custom captions from Table04 are applied only when the main window title does not
         ' contain "Ottica".
         If Not Principale.Text.Contains("Ottica") Then

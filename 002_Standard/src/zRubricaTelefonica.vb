@@ -34,7 +34,7 @@ Public Class zRubricaTelefonica
     Dim RIGHEfatte As Integer = 0 'Numero di righe d'ordine inserite nel foglio in stampa
     Dim RigaI As Integer = 0
 
-    Private Sub RubricaTelefonica_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub zRubricaTelefonica_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         ' The ID column stays in the grid but is hidden. The address lookups and printing read it
         ' from column 0.
@@ -580,7 +580,7 @@ errorHandler:
         RiempiLista()
     End Sub
 
-    Private Sub RubricaTelefonica_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Shown
+    Private Sub zRubricaTelefonica_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Shown
     End Sub
 
     Private Sub Button7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button7.Click

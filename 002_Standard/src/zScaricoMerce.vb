@@ -41,7 +41,7 @@ Public Class zScaricoMerce
     Private Shared Function InternetGetConnectedState(ByRef Description As Integer, ByVal ReservedValue As Integer) As Boolean
     End Function
 
-    Private Sub ScaricoMerce_Load(sender As Object, e As System.EventArgs) Handles MyBase.Load
+    Private Sub zScaricoMerce_Load(sender As Object, e As System.EventArgs) Handles MyBase.Load
 
         ControllaROL()
 
@@ -1278,7 +1278,7 @@ ErroreImpiegato:
     ''' Warehouses are loaded on Shown, and riempicombomagazzini may close the form when there are
     ''' none.
     ''' </summary>
-    Private Sub ScaricoMerce_Shown(sender As Object, e As EventArgs) Handles Me.Shown
+    Private Sub zScaricoMerce_Shown(sender As Object, e As EventArgs) Handles Me.Shown
         Call riempicombomagazzini()
         Call controllo2_0()
 

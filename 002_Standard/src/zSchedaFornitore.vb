@@ -17,13 +17,13 @@ Public Class zSchedaFornitore
     ''' <summary>
     ''' Closing this form shows the supplier list again inside the main MDI window.
     ''' </summary>
-    Private Sub SchedaFornitore_FormClosing(sender As System.Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub zSchedaFornitore_FormClosing(sender As System.Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         zAnagraficaFornitori.MdiParent = Principale
         zAnagraficaFornitori.Show()
     End Sub
 
 
-    Private Sub SchedaFornitore_Load(sender As Object, e As System.EventArgs) Handles MyBase.Load
+    Private Sub zSchedaFornitore_Load(sender As Object, e As System.EventArgs) Handles MyBase.Load
         ' The supplier ID comes from the current row of the list grid. It is copied into hidden
         ' TextBox35 because riempistorico and nuovocontatto read the ID from there rather than
         ' from the field.
@@ -356,7 +356,7 @@ L0:
         cmd.Parameters.AddWithValue("@Nota2", notelunghelahh(1))
         cmd.Parameters.AddWithValue("@Nota3", notelunghelahh(2))
         cmd.Parameters.AddWithValue("@Nota4", notelunghelahh(3))
-        ' The supplier is taken from hidden TextBox35, which is filled in SchedaFornitore_Load.
+        ' The supplier is taken from hidden TextBox35, which is filled in zSchedaFornitore_Load.
         cmd.Parameters.AddWithValue("@FornitoreID", TextBox35.Text)
 
 

@@ -24,7 +24,7 @@ Public Class zScriviMail2
         StatoInternet = var
     End Sub
 
-    Private Sub ScriviMail2_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
+    Private Sub zScriviMail2_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
 
         ' The sender runs first because riempiDAordinazione builds the subject from TextBox1.
         riempicampimittente()

@@ -26,7 +26,7 @@ Public Class zScriviMailM
         StatoInternet = ret
     End Sub
 
-    Private Sub ScriviMail_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub zScriviMailM_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         riempicampimittente()
         ' Index 1 is "Normale", the default priority.
         ComboBox1.SelectedIndex = 1

@@ -211,7 +211,7 @@ Errore:
     Private Sub Cancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Cancel.Click
         Me.Close()
     End Sub
-    Private Sub SelUtente_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub zSelUtente_Load(sender As Object, e As EventArgs) Handles MyBase.Load
     End Sub
 
 

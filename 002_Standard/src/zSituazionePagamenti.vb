@@ -7,7 +7,7 @@ Public Class zSituazionePagamenti
     Dim ID As Integer
     Dim Cliente As String
 
-    Private Sub SituazionePagamenti_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub zSituazionePagamenti_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Int truncates the value, so the ID goes into the queries as a whole number.
         ID = Int(zSchedaCliente.TextBox35.Text)
         ' Single quotes are doubled so the name can be placed inside an SQL string literal.

@@ -29,7 +29,7 @@ Public Class zSituazioneVendite
     Dim controlloDUE_ZERO As Integer = 0
     Dim CLIENTE(NumeroClienti() + 1) As Integer
 
-    Private Sub SituazioneVendite_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub zSituazioneVendite_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ControllaROL()
         riempicomboclienti()
     End Sub
@@ -186,7 +186,7 @@ Public Class zSituazioneVendite
         End If
     End Sub
 
-    Private Sub SituazioneVendite_Shown(sender As Object, e As EventArgs) Handles MyBase.Shown
+    Private Sub zSituazioneVendite_Shown(sender As Object, e As EventArgs) Handles MyBase.Shown
         controllo2_0()
     End Sub
 

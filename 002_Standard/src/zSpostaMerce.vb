@@ -33,7 +33,7 @@ Public Class zSpostaMerce
     Dim objConnectionbis As New MySqlConnection("Data Source=" & Principale.TextBoxiIndirizzo.Text & ";Database=" & Principale.TextBoxiDatabase.Text & ";User=" & Principale.TextBoxiUser.Text & ";Password=" & Principale.TextBoxiPassword.Text & ";Connect Timeout=30;")
     Dim objConnectionbis2 As New MySqlConnection("Data Source=" & Principale.TextBoxiIndirizzo.Text & ";Database=" & Principale.TextBoxiDatabase.Text & ";User=" & Principale.TextBoxiUser.Text & ";Password=" & Principale.TextBoxiPassword.Text & ";Connect Timeout=30;")
 
-    Private Sub ScaricoMerce_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub zSpostaMerce_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
     End Sub
 
@@ -945,7 +945,7 @@ L0:
         '---------------------------------------------------------------------------
     End Sub
 
-    Private Sub SpostaMerce_Shown(sender As Object, e As EventArgs) Handles MyBase.Shown
+    Private Sub zSpostaMerce_Shown(sender As Object, e As EventArgs) Handles MyBase.Shown
         ' The combos are loaded on Shown, so the form is already visible if it closes for lack of
         ' warehouses.
         Call riempicombomagazzini()

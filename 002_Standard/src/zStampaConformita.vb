@@ -10,7 +10,7 @@ Public Class zStampaConformita
     Dim objConnection As New MySqlConnection("Data Source=" & Principale.TextBoxiIndirizzo.Text & ";Database=" & Principale.TextBoxiDatabase.Text & ";User=" & Principale.TextBoxiUser.Text & ";Password=" & Principale.TextBoxiPassword.Text & ";Connect Timeout=30;")
     Dim Pagina As Integer = 1
 
-    Private Sub StampaConformita_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub zStampaConformita_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
     End Sub
 

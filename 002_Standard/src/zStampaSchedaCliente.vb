@@ -302,7 +302,7 @@ Public Class zStampaSchedaCliente
 
     End Sub
 
-    Private Sub StampaSchedaCliente_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub zStampaSchedaCliente_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
     End Sub
 End Class

@@ -49,7 +49,7 @@ Partial Public Class zStampabusta
     ''' The form opens in two modes. Opened from the customer card, it copies that customer's data
     ''' and locks the customer choice. Otherwise it starts with zeros and lists every envelope.
     ''' </summary>
-    Private Sub Stampabusta_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub zStampabusta_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         If Principale.BustaCLi.Text = "SchedaCliente" Then
             Me.TextBox1.Text = zSchedaCliente.TextBox35.Text
             Try

@@ -44,7 +44,7 @@ Partial Public Class zVisualDDT
     Private FIVA3 As Integer
     Private FIVA4 As Integer
 
-    Private Sub InsFattura_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
+    Private Sub zVisualDDT_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
         On Error GoTo Error_Handler
         Dim i As Integer
 

@@ -85,7 +85,7 @@ Partial Public Class zVisualFattura
 
     End Sub
 
-    Private Sub VisualFattura_Shown(sender As Object, e As EventArgs) Handles Me.Shown
+    Private Sub zVisualFattura_Shown(sender As Object, e As EventArgs) Handles Me.Shown
         ' The unlock runs only when online invoicing is on; Shown fires once, on first display.
         If Principale.TextBoxFOL.Text <> 0 Then
             Call SbloccaFattureOnline()

@@ -31,7 +31,7 @@ Partial Public Class zVisualFattura
     Friend WithEvents PrintDocument2 As System.Drawing.Printing.PrintDocument
     Friend WithEvents PrintPreviewDialog1 As System.Windows.Forms.PrintPreviewDialog
 
-    Private Sub InsFattura_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub zVisualFattura_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         ' Any error jumps to errHandler and skips every remaining step, so defaults and Plus
         ' settings may stay unset. A normal run falls through into errHandler with Err.Number 0,

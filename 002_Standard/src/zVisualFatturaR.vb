@@ -59,7 +59,7 @@ Partial Public Class zVisualFatturaR
     ''' Any failure in the steps below jumps to errLoad and ends the load. The later fills, the text
     ''' box defaults and the module check are then skipped.
     ''' </summary>
-    Private Sub InsFattura_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
+    Private Sub zVisualFatturaR_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
         On Error GoTo errLoad
         ' Rows 0 to 3 are written by index. This assumes the grid has no rows before the four are
         ' added.

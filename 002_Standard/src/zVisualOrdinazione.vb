@@ -43,7 +43,7 @@ Partial Public Class zVisualOrdinazione
     ''' Errors raised in the called helpers that have no handler of their own jump to gestioneerrore
     ''' here, which skips every later step.
     ''' </summary>
-    Private Sub InsFattura_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub zVisualOrdinazione_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         On Error GoTo gestioneerrore
         ' Four rows, one per VAT rate; the loop below assumes exactly indexes 0 to 3.
         DataGridView2.Rows.Add(4)

@@ -37,7 +37,7 @@ Partial Public Class zVisualPreventivo
     Friend WithEvents DataGridView2 As System.Windows.Forms.DataGridView
     Friend WithEvents ComboBox3 As System.Windows.Forms.ComboBox
 
-    Private Sub InsFattura_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub zVisualPreventivo_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         'griglia sconti
         On Error GoTo Err_Handler
         ' Four rows, one per VAT rate IVA1 to IVA4 from Principale. Columns 0, 2 and 3 start at

@@ -29,7 +29,7 @@ Partial Public Class zVisualRicevutaFiscale
     ''' returning. A failure in any step jumps to errtext, so the steps after it are skipped,
     ''' including the PLUS check.
     ''' </summary>
-    Private Sub InsFattura_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub zVisualRicevutaFiscale_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         On Error GoTo errtext
         ' Four rows, one per VAT rate taken from the main form in IVA1 to IVA4 order. Amounts are
         ' written with a comma decimal separator.
