@@ -5,7 +5,7 @@ Partial Class Principale
     'Può essere modificata in Progettazione Windows Form.  
     'Non modificarla mediante l'editor del codice.
     <System.Diagnostics.DebuggerStepThrough()> _
-    Private Sub InitializeComponentPart5()
+    Private Sub InitializeComponentCaselleModuli()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(Principale))
         Label52.Size = New System.Drawing.Size(57, 17)
         Label52.TabIndex = 194

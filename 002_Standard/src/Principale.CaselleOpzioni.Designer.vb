@@ -5,7 +5,7 @@ Partial Class Principale
     'Può essere modificata in Progettazione Windows Form.  
     'Non modificarla nell'editor del codice.
     <System.Diagnostics.DebuggerStepThrough()> _
-    Private Sub InitializeComponentPart4()
+    Private Sub InitializeComponentCaselleOpzioni()
         Me.Label9.AutoSize = True
         Me.Label9.Location = New System.Drawing.Point(1500, 335)
         Me.Label9.Margin = New System.Windows.Forms.Padding(4, 0, 4, 0)

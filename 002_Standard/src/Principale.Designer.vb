@@ -860,11 +860,11 @@ Partial Class Principale
         Me.ToolStripMenuItem71.Name = "ToolStripMenuItem71"
         Me.ToolStripMenuItem71.Size = New System.Drawing.Size(305, 32)
         Me.ToolStripMenuItem71.Text = "Invio, Ricezione e Conservazione"
-        Call InitializeComponentPart2()
-        Call InitializeComponentPart3()
-        Call InitializeComponentPart4()
-        Call InitializeComponentPart5()
-        Call InitializeComponentPart6()
+        Call InitializeComponentMenuMerce()
+        Call InitializeComponentMenuOpzioni()
+        Call InitializeComponentCaselleOpzioni()
+        Call InitializeComponentCaselleModuli()
+        Call InitializeComponentControlliForm()
 
     End Sub
 

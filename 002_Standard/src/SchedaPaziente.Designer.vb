@@ -981,13 +981,13 @@ Partial Class SchedaPaziente
         Me.TabPage2.Controls.Add(Me.Button3)
         Me.TabPage2.Controls.Add(Me.Label20)
         Me.TabPage2.Controls.Add(Me.ComboBoxRefrazioneID)
-        Me.InitializeComponentPart2()
-        Me.InitializeComponentPart3()
-        Me.InitializeComponentPart4()
-        Me.InitializeComponentPart5()
-        Me.InitializeComponentPart6()
-        Me.InitializeComponentPart7()
-        Me.InitializeComponentPart8()
+        Me.InitializeComponentTabRefrazione()
+        Me.InitializeComponentTabEsameObiettivo()
+        Me.InitializeComponentTabAltriEsami()
+        Me.InitializeComponentTabOrtottica()
+        Me.InitializeComponentTabPrescrizione()
+        Me.InitializeComponentTabPatologie()
+        Me.InitializeComponentTabProntuario()
     End Sub
 
 End Class

@@ -5,7 +5,7 @@ Partial Class SchedaPaziente
     'Può essere modificata in Progettazione Windows Form.  
     'Non modificarla mediante l'editor del codice.
     <System.Diagnostics.DebuggerStepThrough()> _
-    Private Sub InitializeComponentPart4()
+    Private Sub InitializeComponentTabAltriEsami()
         'TextBoxIride_OS
         '
         Me.TextBoxIride_OS.Size = New System.Drawing.Size(448, 70)

@@ -5,7 +5,7 @@ Partial Class SchedaPaziente
     'Può essere modificata in Progettazione Windows Form.  
     'Non modificarla nell'editor del codice.
     <System.Diagnostics.DebuggerStepThrough()> _
-    Private Sub InitializeComponentPart3()
+    Private Sub InitializeComponentTabEsameObiettivo()
         Me.TextBoxLIU_Cilindro_M_OS.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         Me.TextBoxLIU_Cilindro_L_OS.Location = New System.Drawing.Point(768, 41)
         Me.TextBoxLIU_Cilindro_L_OS.Name = "TextBoxLIU_Cilindro_L_OS"

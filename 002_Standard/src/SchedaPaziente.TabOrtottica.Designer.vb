@@ -5,7 +5,7 @@ Partial Class SchedaPaziente
     'Può essere modificata in Progettazione Windows Form.  
     'Non modificarla mediante l'editor del codice.
     <System.Diagnostics.DebuggerStepThrough()> _
-    Private Sub InitializeComponentPart5()
+    Private Sub InitializeComponentTabOrtottica()
         '
         'Button44
         '

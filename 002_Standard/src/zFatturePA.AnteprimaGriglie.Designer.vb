@@ -5,7 +5,7 @@ Partial Class zFatturePA
     'Può essere modificata in Progettazione Windows Form.
     'Non modificarla mediante l'editor del codice.
     <System.Diagnostics.DebuggerStepThrough()> _
-    Private Sub InitializeComponentPart2()
+    Private Sub InitializeComponentAnteprimaGriglie()
         Me.TabPage28.SuspendLayout()
         Me.Panel115.SuspendLayout()
         Me.Panel62.SuspendLayout()

@@ -5,7 +5,7 @@ Partial Class zFatturePA
     'Può essere modificata in Progettazione Windows Form.  
     'Non modificarla mediante l'editor del codice.
     <System.Diagnostics.DebuggerStepThrough()> _
-    Private Sub InitializeComponentPart5()
+    Private Sub InitializeComponentCedentePrestatore()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(zFatturePA))
         Me.Label50.Size = New System.Drawing.Size(149, 17)
         Me.Label50.TabIndex = 75

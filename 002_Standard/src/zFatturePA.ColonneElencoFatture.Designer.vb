@@ -5,7 +5,7 @@ Partial Class zFatturePA
     'Può essere modificata in Progettazione Windows Form.  
     'Non modificarla nell'editor del codice.
     <System.Diagnostics.DebuggerStepThrough()> _
-    Private Sub InitializeComponentPart12()
+    Private Sub InitializeComponentColonneElencoFatture()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(zFatturePA))
         '
         'DataGridView23

@@ -2,7 +2,7 @@ Partial Class zFatturePA
     Inherits System.Windows.Forms.Form
 
     <System.Diagnostics.DebuggerStepThrough()>
-    Private Sub InitializeComponentPart9()
+    Private Sub InitializeComponentDatiDDT()
         Me.TextBox114.Margin = New System.Windows.Forms.Padding(4)
         Me.TextBox114.Name = "TextBox114"
         Me.TextBox114.Size = New System.Drawing.Size(97, 22)

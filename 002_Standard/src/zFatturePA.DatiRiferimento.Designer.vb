@@ -5,7 +5,7 @@ Partial Class zFatturePA
     'Può essere modificata in Progettazione Windows Form.  
     'Non modificarla mediante l'editor del codice.
     <System.Diagnostics.DebuggerStepThrough()> _
-    Private Sub InitializeComponentPart8()
+    Private Sub InitializeComponentDatiRiferimento()
         Label215.Margin = New System.Windows.Forms.Padding(4, 0, 4, 0)
         Label215.Name = "Label215"
         Label215.Size = New System.Drawing.Size(92, 17)

@@ -5,7 +5,7 @@ Partial Class zFatturePA
     'Può essere modificata in Progettazione Windows Form.  
     'Non modificarla mediante l'editor del codice.
     <System.Diagnostics.DebuggerStepThrough()> _
-    Private Sub InitializeComponentPart10()
+    Private Sub InitializeComponentTrasportoEPagamento()
         '
         'CheckBox49
         '
