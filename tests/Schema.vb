@@ -58,7 +58,8 @@ Public Class Schema
 
         Dim colonne As String = "SELECT m.name || '.' || p.name FROM sqlite_master m JOIN pragma_table_info(m.name) p WHERE m.type = 'table' ORDER BY m.name, p.cid"
         Dim primo, secondo As String
-        Using form As New Standard.Principale()
+        ' The default instance, which the forms that the upgrade opens (FatturePA12) read the path from.
+        Using form As Standard.Principale = Modulo("Principale")
             Casella(form, "TextBox5").Text = Application.StartupPath & "\Database.mdb"
             form.AggiornaDB()
             primo = Sqlite("Database.mdb", colonne)
