@@ -229,9 +229,9 @@ Partial Public Class Principale
                 PRIMO = 0
             End If
 
-            ' The MySQL path uses a narrower condition than the Jet path: one active user plus
-            ' Rinnovo, with no check of TextBoxPass1Ac or TextBoxRinnovo.
-            If (Righe = 1 And Rinnovo = True) Then
+            ' As on the Jet path, one active user is logged in by itself only when TextBoxPass1Ac is
+            ' "NO"; here both branches also need Rinnovo, with no check of TextBoxRinnovo.
+            If (Righe = 1 And TextBoxPass1Ac.Text = "NO" And Rinnovo = True) Then
                 ClientiToolStripMenuItem.Enabled = True
 
                 MerceToolStripMenuItem.Enabled = True
@@ -294,7 +294,7 @@ Partial Public Class Principale
                 End If
                 Exit Sub
 
-            ElseIf (Righe > 1 And Rinnovo = True) Then
+            ElseIf ((Righe > 1 Or (Righe = 1 And TextBoxPass1Ac.Text = "SI")) And Rinnovo = True) Then
 
                 ToolStripMenuItem46.Enabled = True
                 ToolStripMenuItem48.Enabled = False
