@@ -82,8 +82,9 @@ Public Class Utenti
         Assert.AreEqual("L'Utente con username: Luca ha effettuato l'accesso|Luca", Leggi(remota, "SELECT Testo,Utente FROM Operazioni WHERE Testo LIKE '%accesso'"))
     End Sub
 
-    ' Account Utente > Modifica Dati Utente: Luca picked and his password given (Accedi), his surname,
-    ' role and password changed and saved. The audit row names the user of Utente2 (the administrator).
+    ' Account Utente > Modifica Dati Utente: Luca picked and his password given (Accedi), his name,
+    ' surname, role and password changed and saved, then his phone saved in the same form. The audit
+    ' rows name the logged-in user (Mario), not the station's owner of Utente2 (Anna).
     <Test>
     Public Sub ModificaDatiUtente()
         ModificaDatiUtente(False)
@@ -100,6 +101,7 @@ Public Class Utenti
         Try
             If remota Then Remoto(principale, messaggi, Amministratore & ";INSERT INTO Utente2 (ID,Nome) VALUES (1,'Mario')")
             Esegui(remota, Luca)
+            Sqlite("Database.mdb", "UPDATE Utente2 SET Nome='Anna'")
             Premi(principale, "ToolStripMenuItem50")
             Dim modifica As Form = Modulo(Nome(remota, "ModificaUtente"))
             Attendi(Function() modifica.Visible)
@@ -108,6 +110,7 @@ Public Class Utenti
             Casella(modifica, "TextBox9").Text = "luca22"
             CType(Casella(modifica, "Button2"), Button).PerformClick()
             Assert.AreEqual("Neri|luca22|Dipendente", Casella(modifica, "TextBox2").Text & "|" & Casella(modifica, "TextBox3").Text & "|" & Casella(modifica, "ComboBox1").Text)
+            Casella(modifica, "TextBox1").Text = "Lucio"
             Casella(modifica, "TextBox2").Text = "Bruni"
             Casella(modifica, "TextBox3").Text = "luca3333"
             Casella(modifica, "TextBox4").Text = "luca3333"
@@ -115,12 +118,16 @@ Public Class Utenti
             ruoli.SelectedIndex = ruoli.Items.IndexOf("Collaboratore")
             CType(Casella(modifica, "Button1"), Button).PerformClick()
             Assert.AreEqual("Dati Modificati", Casella(modifica, "TextBox8").Text)
+            Casella(modifica, "TextBox8").Text = ""
+            Casella(modifica, "TextBox6").Text = "0123456"
+            CType(Casella(modifica, "Button1"), Button).PerformClick()
+            Assert.AreEqual("Dati Modificati", Casella(modifica, "TextBox8").Text)
             Assert.IsEmpty(messaggi)
         Finally
             Esci(principale)
         End Try
-        Assert.AreEqual("Luca|Bruni|pyge7777|Collaboratore|SI", Leggi(remota, "SELECT Nome,Cognome,Password,Ruolo,Attivo FROM Utente WHERE Nome='Luca'"))
-        Assert.AreEqual("Modificato l'Utente: Luca in Luca con il ruolo di Collaboratore|Mario", Leggi(remota, "SELECT Testo,Utente FROM Operazioni WHERE Testo LIKE 'Modificato l%'"))
+        Assert.AreEqual("Lucio|Bruni|pyge7777|Collaboratore|0123456|SI", Leggi(remota, "SELECT Nome,Cognome,Password,Ruolo,Telefono,Attivo FROM Utente WHERE Nome='Lucio'"))
+        Assert.AreEqual("Modificato l'Utente: Luca in Lucio con il ruolo di Collaboratore|Mario" & vbLf & "Modificato l'Utente: Lucio in Lucio con il ruolo di Collaboratore|Mario", Leggi(remota, "SELECT Testo,Utente FROM Operazioni WHERE Testo LIKE 'Modificato l%' ORDER BY ID"))
     End Sub
 
     ' Account Utente > Elenco Utenti lists every user, active or not, without the password.

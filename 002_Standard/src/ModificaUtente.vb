@@ -201,7 +201,7 @@ ERRORI:
         ComboBox1.Text = ComboBox1.Text.Replace("'", "''")
         TextBox1.Text = TextBox1.Text.Replace("'", "''")
         TextBox2.Text = TextBox2.Text.Replace("'", "''")
-        SQL = "INSERT INTO Operazioni (Data,Ora,Testo,Utente) VALUES ('" & Now.Date & "','" & Now.Hour & ":" & Now.Minute & "','Modificato l''Utente: " & ComboBox2.Text.Replace("'", "''") & " in " & TextBox1.Text & " con il ruolo di " & ComboBox1.Text & "','" & NomeUTENTE.Replace("'", "''") & "');"
+        SQL = "INSERT INTO Operazioni (Data,Ora,Testo,Utente) VALUES ('" & Now.Date & "','" & Now.Hour & ":" & Now.Minute & "','Modificato l''Utente: " & ComboBox2.Text.Replace("'", "''") & " in " & TextBox1.Text & " con il ruolo di " & ComboBox1.Text & "','" & UTENZA & "');"
         Dim objCommand2 As New OleDbCommand(SQL, objConnection)
         Dim dr2 As OleDbDataAdapter
         dr2 = objCommand2.ExecuteScalar

@@ -163,12 +163,13 @@ ErrorForm:
         Sql1 = "INSERT INTO Operazioni (Data,Ora,Testo,Utente) VALUES ('" & Principale.DataMySql(Now.Date, "D") & "','" & Principale.DataMySql(Now.Date, "D") & " " & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "',@Testo,@Utente);"
         Dim objCmd3 As New MySqlCommand(Sql1, objConnection)
         objCmd3.Parameters.AddWithValue("@Testo", "Modificato l'Utente: " & ComboBox2.Text & " in " & TextBox1.Text & " con il ruolo di " & ComboBox1.Text)
-        objCmd3.Parameters.AddWithValue("@Utente", NOMEORI)
+        objCmd3.Parameters.AddWithValue("@Utente", Principale.TextBox6.Text)
         Dim myData1 As MySqlDataAdapter = objCmd3.ExecuteScalar
 
         If objConnection.State = ConnectionState.Open Then
             objConnection.Close()
         End If
+        ComboBox2.Text = TextBox1.Text
         TextBox8.Text = "Dati Modificati"
         Exit Sub
 ErrorForm:
