@@ -39,8 +39,8 @@ Partial Public Class Principale
     Friend WithEvents ToolStripSeparator51 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents ToolStripMenuItem71 As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents GiornalieroToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Public WithEvents TCP00F As System.Net.WebClient
-    Public WithEvents TCP00B As System.Net.WebClient
+    Public WithEvents TCP00F As New System.Net.WebClient
+    Public WithEvents TCP00B As New System.Net.WebClient
 
     Private Sub Principale_Enter(sender As Object, e As EventArgs) Handles Me.Enter
 
