@@ -43,6 +43,7 @@ Public Class FatturePA
         Assert.AreEqual("1|" & Date.Today.Year, Sqlite("Database.mdb", "SELECT Numero,Anno FROM DocFtPA"))
         Assert.AreEqual("2|IT_01234567890_00001.xml|SI", Sqlite("Database.mdb", "SELECT Numero,NomeFile,Generata FROM FattureElettroniche"))
         Assert.AreEqual("Comune di Roma|02438750586", Sqlite("Database.mdb", "SELECT RagSociale,Piva FROM ClienteFattura WHERE Fattura=(SELECT ID FROM Fatture WHERE Numero=2)"))
+        Assert.AreEqual("Via Roma|10|00100|Roma|IT", Sqlite("Database.mdb", "SELECT Via,N,CAP,trim(Citta),Stato FROM IntestazioneFattura WHERE Fattura=(SELECT ID FROM Fatture WHERE Numero=2)"))
         Dim documento As New Xml.XmlDocument()
         documento.Load(xml)
         Dim testo As String = documento.OuterXml
@@ -207,6 +208,7 @@ Public Class FatturePA
         Assert.AreEqual("1|" & Date.Today.Year, SuMariaDB("SELECT Numero,Anno FROM DocFtPA"))
         Assert.AreEqual("2|IT_01234567890_00001.xml|SI", SuMariaDB("SELECT Numero,NomeFile,Generata FROM FattureElettroniche"))
         Assert.AreEqual("0", Sqlite("Database.mdb", "SELECT count(*) FROM FattureElettroniche"))
+        Assert.AreEqual("Via Roma|10|00100|Roma|IT", SuMariaDB("SELECT Via,N,CAP,trim(Citta),Stato FROM IntestazioneFattura WHERE Fattura=(SELECT ID FROM Fatture WHERE Numero=2)"))
         Dim documento As New Xml.XmlDocument()
         documento.Load(xml)
         For Each atteso As String In {"<IdPaese>IT</IdPaese><IdCodice>01234567890</IdCodice></IdTrasmittente>", "<Denominazione>Comune di Roma</Denominazione>", "<Descrizione>Montatura Aurora</Descrizione>", "<Descrizione>Lenti progressive</Descrizione>", "<ImponibileImporto>400.00</ImponibileImporto>"}

@@ -53,10 +53,10 @@ Partial Public Class FatturePA
             'inserisco nella tabella Intestazione
             Dim MittenteNom As String = TextBox13.Text.Replace("'", "''")
             Dim MittenteNS As String = TextBox23.Text.Replace("'", "''")
-            Dim MittenteCitta As String = TextBox34.Text.Replace("'", "''")
-            Dim MittenteProv As String = TextBox25.Text.Replace("'", "''")
-            Dim MittenteStato As String = TextBox26.Text.Replace("'", "''")
-            Dim MittenteRegi As String = ComboBox3.Text.Replace("'", "''")
+            Dim MittenteCivico As String = TextBox24.Text.Replace("'", "''")
+            Dim MittenteCAP As String = TextBox25.Text.Replace("'", "''")
+            Dim MittenteCitta As String = TextBox26.Text.Replace("'", "''")
+            Dim MittenteStato As String = ComboBox3.Text.Replace("'", "''")
             Dim MittenteLogo As String
             Dim MittenteRea As String
             Dim MittenteIva As String = TextBox11.Text.Replace("'", "''")
@@ -72,7 +72,7 @@ Partial Public Class FatturePA
             imp002.Read()
             IDDelleFattura = imp002(0)
             imp002.Close()
-            Query = "INSERT INTO IntestazioneFattura (Fattura,Nome,Via,N,CAP,Citta,Stato,Piva,CF,Reg,Logo) VALUES (" & IDDelleFattura & ",'" & MittenteNom & "','" & MittenteNS & "','" & MittenteCitta & "','" & MittenteProv & "','" & MittenteStato & "','" & MittenteRegi & "','" & MittenteIva & "','" & MittenteCodFis & "','" & MittenteRea & "','" & MittenteLogo & "')"
+            Query = "INSERT INTO IntestazioneFattura (Fattura,Nome,Via,N,CAP,Citta,Stato,Piva,CF,Reg,Logo) VALUES (" & IDDelleFattura & ",'" & MittenteNom & "','" & MittenteNS & "','" & MittenteCivico & "','" & MittenteCAP & "','" & MittenteCitta & "','" & MittenteStato & "','" & MittenteIva & "','" & MittenteCodFis & "','" & MittenteRea & "','" & MittenteLogo & "')"
             Dim objcmd003 As New OleDbCommand(Query, objConnection)
             Dim objDR2 As OleDbDataAdapter
             objDR2 = objcmd003.ExecuteScalar()

@@ -68,9 +68,9 @@ Partial Public Class zFatturePA
             StrragsocialeMittente = TextBox13.Text
             Dim SVia, Scitta, SNCivico, SCAP, SStato, Spartitaiva, Srag, Sanno, NMercato, LogoNomeFile As String
             SVia = TextBox23.Text
-            SNCivico = TextBox34.Text
-            Scitta = TextBox25.Text
-            SCAP = TextBox26.Text
+            SNCivico = TextBox24.Text
+            Scitta = TextBox26.Text
+            SCAP = TextBox25.Text
             SStato = ComboBox3.Text
             Spartitaiva = TextBox11.Text
             Srag = TextBox12.Text
