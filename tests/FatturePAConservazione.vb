@@ -27,6 +27,30 @@ Public Class FatturePAConservazione
         Assert.AreEqual("Fatture PA", Sqlite("Database.mdb", "SELECT Descrizione FROM PdA"))
     End Sub
 
+    ' The closed PdA double-clicked, then a new one picked in the list and deleted: the one picked
+    ' goes, the closed one stays.
+    <Test>
+    Public Sub FatturePAEliminaIlPdAScelto()
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Try
+            Dim fpa As Form = Pacchetti(principale)
+            Casella(fpa, "TextBox364").Text = "PdA2027"
+            Clicca(fpa, "Button92")
+            Dim griglia As DataGridView = Casella(fpa, "DataGridView24")
+            griglia.CurrentCell = griglia.Item(1, 0)
+            Solleva(griglia, "OnCellDoubleClick", New DataGridViewCellEventArgs(1, 0))
+            griglia.CurrentCell = griglia.Item(1, 1)
+            Solleva(griglia, "OnCellClick", New DataGridViewCellEventArgs(1, 1))
+            messaggi.Clear()
+            Clicca(fpa, "Button83")
+            Assert.AreEqual({"Eliminare i dati del PdA ID:PdA2027?"}, messaggi.ToArray())
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual("PdA2026", Sqlite("Database.mdb", "SELECT IDPdA FROM PdA"))
+    End Sub
+
     ' Undoing the signed state of the iPdA picked in its list resets that row and deletes its
     ' signed file from the package's folder.
     <Test>

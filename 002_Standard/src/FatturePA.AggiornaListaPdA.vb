@@ -326,9 +326,8 @@ Partial Public Class FatturePA
             Else
                 comando = New OleDbCommand("UPDATE PdA SET Descrizione=? WHERE ID=?", objConnection)
                 comando.Parameters.AddWithValue("?", TextBox361.Text)
-                ' TextBox367 must hold the numeric ID set by double-clicking a package row; CInt
-                ' fails on empty or non-numeric text.
-                comando.Parameters.AddWithValue("?", CInt(TextBox367.Text))
+                ' The UPDATE targets the selected row, the one the prompt and the closed check name.
+                comando.Parameters.AddWithValue("?", CInt(DataGridView24.Item(0, DataGridView24.CurrentRow.Index).Value))
                 adattatore = comando.ExecuteScalar
             End If
 
@@ -388,9 +387,9 @@ Partial Public Class FatturePA
                 Exit Sub
             Else
                 comando = New OleDbCommand("DELETE FROM PdA WHERE ID=?", objConnection)
-                ' The DELETE also takes its target from TextBox367, so a row must have been
-                ' double-clicked first.
-                comando.Parameters.AddWithValue("?", CInt(TextBox367.Text))
+                ' The DELETE takes its target from the selected row, the one the prompt and the
+                ' closed check name.
+                comando.Parameters.AddWithValue("?", CInt(DataGridView24.Item(0, DataGridView24.CurrentRow.Index).Value))
                 adattatore = comando.ExecuteScalar
             End If
 
