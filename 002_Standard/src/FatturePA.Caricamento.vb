@@ -34,7 +34,7 @@ Partial Public Class FatturePA
     Friend WithEvents FolderBrowserDialog3 As System.Windows.Forms.FolderBrowserDialog
     Friend WithEvents Label445 As System.Windows.Forms.Label
     Friend WithEvents Panel130 As System.Windows.Forms.Panel
-    Public WithEvents TCP00 As System.Net.WebClient
+    Public WithEvents TCP00 As New System.Net.WebClient
 
     Public Function NumeroClienti() As Object
         Dim NumeroCl As Integer = 0

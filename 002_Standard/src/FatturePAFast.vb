@@ -40,7 +40,7 @@ Partial Public Class FatturePAFast
 
     Dim objConnection As New System.Data.OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Principale.TextBox5.Text & ";Persist Security Info=False")
     Dim objConnectionFTPA As New System.Data.OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Application.StartupPath & "\FTPADB.mdb;Persist Security Info=False")
-    Public WithEvents TCP00 As WebClient
+    Public WithEvents TCP00 As New WebClient
     Public WithEvents TCP00A As WebClient
     Dim AvvioCompleto As Integer
 
