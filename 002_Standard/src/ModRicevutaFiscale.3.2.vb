@@ -140,7 +140,7 @@ Partial Public Class ModRicevutaFiscale
         DataAdapter6 = comandosql6.ExecuteScalar()
 
         'inserisco il cliente
-        sql = "SELECT count(*) FROM Anagrafica WHERE ID=" & CLIENTE(ComboBox1.SelectedIndex) & ""
+        sql = "SELECT count(*) FROM Anagrafica WHERE ID=" & CLIENTE(ComboBox8.SelectedIndex) & ""
 
         comandosql_1 = New OleDbCommand(sql, objConnection)
         risultato = comandosql_1.ExecuteReader
@@ -152,16 +152,16 @@ Partial Public Class ModRicevutaFiscale
         ' the user is warned.
         If risultato(0) = 1 And CheckBox2.Checked = True Then
 
-            sql = "SELECT * FROM Anagrafica WHERE ID=" & CLIENTE(ComboBox1.SelectedIndex) & ""
+            sql = "SELECT * FROM Anagrafica WHERE ID=" & CLIENTE(ComboBox8.SelectedIndex) & ""
             comandosql11 = New OleDbCommand(sql, objConnection)
             risultato3 = comandosql11.ExecuteReader
             risultato3.Read()
 
-            ' Anagrafica columns are read by position; the name is in column 2, the surname in
+            ' Anagrafica columns are read by position; the surname is in column 2, the name in
             ' column 3, and column 31 goes to the Provincia field.
             ragsociale = risultato3(1).ToString
-            cognome = risultato3(3).ToString
-            nome = risultato3(2).ToString
+            cognome = risultato3(2).ToString
+            nome = risultato3(3).ToString
             via = risultato3(8).ToString
             numero = risultato3(9).ToString
             cap = risultato3(10).ToString
