@@ -441,7 +441,7 @@ errlabel:
   End Sub
 
   Private Sub DataGridView1_SelectionChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataGridView1.SelectionChanged
-    If Me.DataGridView1.CurrentRow.Index <> Me.DataGridView1.RowCount Then
+    If Me.DataGridView1.CurrentRow IsNot Nothing Then
       Me.Button2.Enabled = True
       Me.Button3.Enabled = True
     Else
