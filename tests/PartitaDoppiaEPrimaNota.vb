@@ -44,6 +44,37 @@ Public Class PartitaDoppiaEPrimaNota
         Assert.AreEqual("Cassa negozio|Cassa" & vbLf & "Nessun Dato|Cliente", Sqlite("Database.mdb", "SELECT Descrizione,TIPOLOGIA FROM ContiPD ORDER BY ID"))
     End Sub
 
+    ' Partita Doppia's accounts: one in a grouping and sub-grouping loaded for editing, then one in
+    ' none loaded and its IBAN changed: each shows its own grouping ids, and the second keeps none.
+    <Test>
+    Public Sub PartitaDoppiaContoModificatoTieneIRaggruppamenti()
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Dim scelti As New List(Of String)
+        Try
+            Sqlite("Database.mdb", "INSERT INTO RagContiPD (Descrizione) VALUES ('Clienti'),('Fornitori');INSERT INTO SottoRagContiPD (Descrizione) VALUES ('Milano');" &
+                   "INSERT INTO ContiPD (Descrizione,Piva,CODFISC,IBAN,TIPOLOGIA,IDRag,IDSRag) VALUES ('Cassa negozio','','','','Cassa',2,1),('Banca Intesa','','','','Banca',0,0);")
+            Premi(principale, "ToolStripMenuItem36")
+            Dim form As Form = Modulo("PartitaDoppia")
+            Attendi(Function() form.Visible)
+            CType(Casella(form, "TabControl1"), TabControl).SelectedIndex = 1 ' Conti
+            Dim conti As DataGridView = Casella(form, "DataGridView1")
+            For Each riga As Integer In {0, 1}
+                conti.CurrentCell = conti.Rows(riga).Cells(1)
+                Fatture.Invoca(conti, "OnCellClick", New DataGridViewCellEventArgs(1, riga))
+                Clic(form, "Button1") ' Modifica il conto scelto
+                scelti.Add(String.Join("/", {"ComboBox8", "ComboBox9"}.Select(Function(c) Casella(form, c).Text)))
+            Next
+            Casella(form, "TextBox8").Text = "IT00A0000000000000000000002"
+            Clic(form, "Button3") ' Modifica conto
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual("2/1|0/0", String.Join("|", scelti))
+        Assert.AreEqual("Cassa negozio||2|1" & vbLf & "Banca Intesa|IT00A0000000000000000000002|0|0", Sqlite("Database.mdb", "SELECT Descrizione,IBAN,IDRag,IDSRag FROM ContiPD ORDER BY ID"))
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+    End Sub
+
     ' Prima Nota Libera opened on two clients entered without a VAT number: both are listed.
     <Test>
     Public Sub PrimaNotaClientiSenzaPartitaIva()

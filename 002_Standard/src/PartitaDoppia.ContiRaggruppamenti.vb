@@ -48,8 +48,8 @@ Partial Public Class PartitaDoppia
         TextBox7.Text = DataGridView1.Item(3, DataGridView1.CurrentRow.Index).Value
         TextBox8.Text = DataGridView1.Item(4, DataGridView1.CurrentRow.Index).Value
         ComboBox1.SelectedItem = DataGridView1.Item(5, DataGridView1.CurrentRow.Index).Value
-        ComboBox8.SelectedItem = DataGridView1.Item(6, DataGridView1.CurrentRow.Index).Value
-        ComboBox9.SelectedItem = DataGridView1.Item(7, DataGridView1.CurrentRow.Index).Value
+        ComboBox8.SelectedIndex = ComboBox8.FindStringExact(CStr(DataGridView1.Item(6, DataGridView1.CurrentRow.Index).Value))
+        ComboBox9.SelectedIndex = ComboBox9.FindStringExact(CStr(DataGridView1.Item(7, DataGridView1.CurrentRow.Index).Value))
     End Sub
 
     Private Sub Button3_Click(sender As Object, e As EventArgs) Handles Button3.Click
