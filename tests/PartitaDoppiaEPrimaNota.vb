@@ -75,6 +75,26 @@ Public Class PartitaDoppiaEPrimaNota
         Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
     End Sub
 
+    ' Partita Doppia on a new shop, with no accounts yet: the edit button pressed on the empty list
+    ' loads nothing, so the save that follows reports that no account is chosen.
+    <Test>
+    Public Sub PartitaDoppiaModificaContoSenzaConti()
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Try
+            Premi(principale, "ToolStripMenuItem36")
+            Dim form As Form = Modulo("PartitaDoppia")
+            Attendi(Function() form.Visible)
+            CType(Casella(form, "TabControl1"), TabControl).SelectedIndex = 1 ' Conti
+            Clic(form, "Button1") ' Modifica il conto scelto
+            Clic(form, "Button3") ' Modifica conto
+            Assert.AreEqual({"Nessun Conto selezionato."}, messaggi.ToArray())
+        Finally
+            Esci(principale)
+        End Try
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+    End Sub
+
     ' Prima Nota Libera opened on two clients entered without a VAT number: both are listed.
     <Test>
     Public Sub PrimaNotaClientiSenzaPartitaIva()

@@ -39,6 +39,7 @@ Partial Public Class PartitaDoppia
     End Sub
 
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
+        If DataGridView1.CurrentRow Is Nothing Then Exit Sub
 
         TextBox4.Text = TextBox2.Text
         TextBox9.Text = TextBox1.Text
