@@ -128,13 +128,13 @@ Partial Public Class DelDDT
 
         'inserisce dati del fornitore
 
-        c = "SELECT count(*) FROM Fornitori WHERE ID=" & CLIENTE(ComboBox1.SelectedIndex) & ""
+        c = "SELECT count(*) FROM Fornitori WHERE ID=" & CLIENTE(ComboBox8.SelectedIndex) & ""
         cmd5 = New OleDbCommand(c, objConnection)
         cn1 = cmd5.ExecuteReader
         cn1.Read()
 
         If cn1(0) = 1 Then
-            c = "SELECT * FROM Fornitori WHERE ID=" & CLIENTE(ComboBox1.SelectedIndex) & ""
+            c = "SELECT * FROM Fornitori WHERE ID=" & CLIENTE(ComboBox8.SelectedIndex) & ""
             Dim cmd7 As OleDbCommand
             cmd7 = New OleDbCommand(c, objConnection)
             Dim cn2 As OleDbDataReader
@@ -144,8 +144,8 @@ Partial Public Class DelDDT
             ' Customer fields are read by column position, so reordering the Fornitori columns
             ' changes which value lands in which ClienteDDT field.
             in6 = cn2(1).ToString
-            cogn = cn2(3).ToString
-            nome = cn2(2).ToString
+            cogn = cn2(2).ToString
+            nome = cn2(3).ToString
             x1 = cn2(8).ToString
             in1 = cn2(9).ToString
             in2 = cn2(10).ToString
@@ -176,6 +176,17 @@ Partial Public Class DelDDT
 
         Else
             MsgBox("I Dati del Cliente sono stati rimossi dal DataBase!" & vbCr & "La fattura sarà emessa con i dati visualizzati.", MsgBoxStyle.Exclamation)
+            in6 = TextBox20.Text
+            cogn = TextBox19.Text
+            nome = TextBox21.Text
+            x1 = TextBox4.Text
+            in1 = TextBox5.Text
+            in2 = TextBox7.Text
+            in5 = TextBox3.Text
+            intes = TextBox8.Text
+            a2 = TextBox9.Text
+            inte = TextBox18.Text
+            in7 = TextBox22.Text
             ComboBox1.Text = ComboBox1.Text.Replace("'", "''")
             TextBox8.Text = TextBox8.Text.Replace("'", "''")
             TextBox3.Text = TextBox3.Text.Replace("'", "''")

@@ -133,8 +133,8 @@ Partial Public Class zDelDDT
         Dim objadapter66 As MySqlDataAdapter = myCommand.ExecuteScalar()
 
         'Inserisco i Dati riguardanti il Cliente 
-        Dim mystringasql As String = "SELECT count(*) FROM Fornitori WHERE ID=" & CLIENTE(ComboBox1.SelectedIndex) & ""
-        ' The customer ID is taken from CLIENTE at the position selected in ComboBox1. An index
+        Dim mystringasql As String = "SELECT count(*) FROM Fornitori WHERE ID=" & CLIENTE(ComboBox8.SelectedIndex) & ""
+        ' The customer ID is taken from CLIENTE at the position selected in ComboBox8. An index
         ' with no entry, including -1 when nothing is selected, raises an exception here.
         Dim cmd2 As MySqlCommand = New MySqlCommand(mystringasql, objConnection)
         Dim _reader4zz As MySqlDataReader = cmd2.ExecuteReader
@@ -143,15 +143,15 @@ Partial Public Class zDelDDT
         _reader4zz.Close()
         If esisteCliente = 1 Then
             'Se vero, significa che c'è un cliente in archivio correttamente e posso prenderne tutti  i dati!
-            mystringasql = "SELECT * FROM Fornitori WHERE ID=" & CLIENTE(ComboBox1.SelectedIndex) & ""
+            mystringasql = "SELECT * FROM Fornitori WHERE ID=" & CLIENTE(ComboBox8.SelectedIndex) & ""
             Dim cmd3zz As MySqlCommand = New MySqlCommand(mystringasql, objConnection)
             Dim _reader3zz As MySqlDataReader = cmd3zz.ExecuteReader
             _reader3zz.Read()
             ' Customer fields are read by column position in Fornitori. Item 31 is the province,
             ' so the table needs at least 32 columns.
             ModCliente = _reader3zz.Item(1).ToString
-            ModCogn = _reader3zz.Item(3).ToString
-            ModNome = _reader3zz.Item(2).ToString
+            ModCogn = _reader3zz.Item(2).ToString
+            ModNome = _reader3zz.Item(3).ToString
             ModVia = _reader3zz.Item(8).ToString
             ModNC = _reader3zz.Item(9).ToString
             ModCap = _reader3zz.Item(10).ToString
@@ -189,6 +189,17 @@ Partial Public Class zDelDDT
             Dim _reader3asZZZZ As MySqlDataAdapter = cmd3asZZZZ.ExecuteScalar()
         Else
             MsgBox("I Dati del Cliente sono stati rimossi dal DataBase!" & vbCr & "La fattura sarà emessa con i dati visualizzati.", MsgBoxStyle.Exclamation)
+            ModCliente = TextBox20.Text
+            ModCogn = TextBox19.Text
+            ModNome = TextBox21.Text
+            ModVia = TextBox4.Text
+            ModNC = TextBox5.Text
+            ModCap = TextBox7.Text
+            ModCitta = TextBox3.Text
+            ModPiva = TextBox8.Text
+            ModCF = TextBox9.Text
+            ModNazio = TextBox18.Text
+            ModProvincia = TextBox22.Text
             'Eseguo l'else di prima
             ComboBox1.Text = ComboBox1.Text.Replace("'", "''")
             TextBox8.Text = TextBox8.Text.Replace("'", "''")
@@ -215,8 +226,7 @@ Partial Public Class zDelDDT
             mystringasql = "UPDATE ClienteDDT SET RagSociale=@ragsociale,Cognome=@cognome,Nome=@nome,Via=@via,N=@n,CAP=@cap,Città=@citta,Piva=@piva,CF=@cf,Stato=@stato,Provincia=@provincia,Intestazione=@intestazione WHERE Fattura=" & ID_SCELTO
 
             Dim cmd3as As MySqlCommand = New MySqlCommand(mystringasql, objConnection)
-            ' In this branch the values are those left by the company heading step. ModCliente,
-            ' ModCogn and ModProvincia are still empty strings.
+            ' In this branch the values are the displayed fields, taken before they were escaped.
             cmd3as.Parameters.AddWithValue("@ragsociale", ModCliente)
             cmd3as.Parameters.AddWithValue("@cognome", ModCogn)
             cmd3as.Parameters.AddWithValue("@nome", ModNome)
