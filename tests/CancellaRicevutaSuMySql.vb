@@ -1,7 +1,8 @@
 Imports NUnit.Framework
 
-' Cancella Ricevuta Fiscale on MariaDB (zDelRicevutaFiscale, after the switch) opened from its menu
-' item on receipt 1 of March 2025 of Fatture, picked by its year, month and number.
+' Cancella Ricevuta Fiscale on MariaDB (zDelRicevutaFiscale, after the switch), and where said on the
+' Access files (DelRicevutaFiscale), opened from its menu item on receipt 1 of March 2025 of Fatture,
+' picked by its year, month and number.
 <TestFixture>
 Public Class CancellaRicevutaSuMySql
 
@@ -23,12 +24,24 @@ Public Class CancellaRicevutaSuMySql
                End Sub)
     End Sub
 
-    ' The receipt put on MariaDB, the form opened from its menu item, the receipt picked and seen.
-    Private Shared Sub Mostra(ByVal ricevuta As String, ByVal verifica As Action(Of Form))
+    ' The receipt's client, the second of the list (Verdi), is the one whose ID the form keeps.
+    <Test>
+    Public Sub DelRicevutaFiscaleTieneLIdDelCliente()
+        Mostra(Fatture.UnaRicevuta, Sub(form) Assert.AreEqual(LeggiSu(False, "SELECT ID FROM Anagrafica WHERE Cognome='Verdi'"), Casella(form, "TextBox6").Text), False)
+    End Sub
+
+    <Test>
+    Public Sub zCancellaRicevutaTieneLIdDelCliente()
+        Mostra(Fatture.UnaRicevuta, Sub(form) Assert.AreEqual(LeggiSu(True, "SELECT ID FROM Anagrafica WHERE Cognome='Verdi'"), Casella(form, "TextBox6").Text))
+    End Sub
+
+    ' The receipt put on MariaDB (on the Access files where not remoto), the form opened from its menu
+    ' item, the receipt picked and seen.
+    Private Shared Sub Mostra(ByVal ricevuta As String, ByVal verifica As Action(Of Form), Optional ByVal remoto As Boolean = True)
         Dim messaggi As New List(Of String)
         Dim principale As Standard.Principale = Accedi(messaggi)
         Try
-            Dim form As Form = Fatture.ApriLavoro(principale, True, messaggi, Fatture.DatiSocietari & Fatture.DueClienti & Fatture.Tabelle & ricevuta, "ToolStripMenuItem20", "DelRicevutaFiscale")
+            Dim form As Form = Fatture.ApriLavoro(principale, remoto, messaggi, Fatture.DatiSocietari & Fatture.DueClienti & Fatture.Tabelle & ricevuta, "ToolStripMenuItem20", "DelRicevutaFiscale")
             Fatture.ScegliDocumento(form)
             Assert.AreEqual(0, messaggi.Count, String.Join(" / ", messaggi))
             verifica(form)
