@@ -129,6 +129,12 @@ Public Class Clienti
                 CType(Casella(registro, "ComboBox3"), ComboBox).SelectedItem = "Progressiva"
                 Premi(registro, "Button10")
                 Assert.AreEqual("Rossi", trovati(), "lens detail")
+                ' The same lens detail among the clients whose notes hold a text.
+                Archivio(remota, "UPDATE Anagrafica SET Nota2='allergia'")
+                CType(Casella(registro, "RadioButton10"), RadioButton).Checked = True ' Note
+                Scrivi(registro, "TextBox1", "allerg")
+                Premi(registro, "Button10")
+                Assert.AreEqual("Rossi", trovati(), "lens detail, by notes")
             End If
         Finally
             Esci(principale)

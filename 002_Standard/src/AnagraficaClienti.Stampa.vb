@@ -375,6 +375,7 @@ Partial Public Class AnagraficaClienti
         Dim CampoRicerca As String = ""
         Dim Testo1, Testo2 As String
         Dim Condizione As String = ""
+        Dim TestoNote As String = ""
         Dim Ordinamento As String = "Visite"
 
         ' The "*Mostra Tutti*" placeholder becomes an empty pattern, so a starts-with search turns
@@ -417,6 +418,13 @@ Partial Public Class AnagraficaClienti
             End If
 
         End If
+        ' For a note search the typed text is looked for in the four notes, as riempilistaNote does.
+        If RadioButton10.Checked = True Then
+            CampoRicerca = "Cognome"
+            Condizione = " AND (Nota1 LIKE ? OR Nota2 LIKE ? OR Nota3 LIKE ? OR Nota4 LIKE ?)"
+            TestoNote = "%" & Testo1 & "%"
+            Testo1 = ""
+        End If
 
         ' Doubling single quotes keeps a name such as D'Amico inside the SQL string literal.
         Testo1 = Testo1.Replace("'", "''")
@@ -433,6 +441,11 @@ Partial Public Class AnagraficaClienti
         End If
 
         ObjCommand = New OleDb.OleDbCommand(Sql, objConnection)
+        If RadioButton10.Checked = True Then
+            For n = 1 To 4
+                ObjCommand.Parameters.AddWithValue("?", TestoNote)
+            Next
+        End If
         Reader = ObjCommand.ExecuteReader
         Reader.Read()
         ' The count is read first because the loop below needs it as its bound, and a zero count
@@ -456,6 +469,11 @@ Partial Public Class AnagraficaClienti
             End If
 
             ObjCommand = New OleDb.OleDbCommand(Sql, objConnection)
+            If RadioButton10.Checked = True Then
+                For n = 1 To 4
+                    ObjCommand.Parameters.AddWithValue("?", TestoNote)
+                Next
+            End If
             Reader = ObjCommand.ExecuteReader
 
             ' The count query uses the same WHERE clause as this SELECT, so reading exactly
