@@ -75,4 +75,21 @@ Public Class Schema
         Assert.AreEqual(primo, secondo)
     End Sub
 
+    ' A Database.mdb from before MerceDistinct, with each Merce twice in Materiale: the upgrade keeps
+    ' the newest row of each.
+    <Test>
+    Public Sub AggiornaDBTieneUnaSolaRigaDiMaterialePerMerce()
+        For Each db As String In {"Database", "Upgrade"}
+            CreaDatabase(db)
+        Next
+        Sqlite("Database.mdb", "ALTER TABLE Materiale DROP COLUMN MerceDistinct; INSERT INTO Materiale (ID,Nome,Merce) VALUES (1,'A',5),(2,'A',5),(3,'B',7),(4,'B',7)")
+        Dim timer As Timer = RispondiMessaggi(New List(Of String), DialogResult.No)
+        Using form As Standard.Principale = Modulo("Principale")
+            Casella(form, "TextBox5").Text = Application.StartupPath & "\Database.mdb"
+            form.AggiornaDB()
+        End Using
+        timer.Stop()
+        Assert.AreEqual("2|5" & vbLf & "4|7", Sqlite("Database.mdb", "SELECT ID,Merce FROM Materiale ORDER BY ID"))
+    End Sub
+
 End Class

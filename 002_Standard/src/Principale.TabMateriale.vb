@@ -176,14 +176,13 @@ Partial Public Class Principale
             Dim NumRec = myReaderOcx1.Item(0)
             myReaderOcx1.Close()
             If NumRec > 0 Then
-                ' DISTINCT covers both Merce and ID, and rows arrive highest ID first. Each DELETE
-                ' keeps the row just read and removes every other row with the same Merce. For
-                ' example, if Merce 7 sits at IDs 3 and 9, row 9 is read first and row 3 is
-                ' removed.
-                MySql = "SELECT Distinct(Merce),ID FROM Materiale ORDER BY ID DESC"
+                ' One row for each Merce, with its highest ID. Each DELETE keeps that row and
+                ' removes every other row with the same Merce. For example, if Merce 7 sits at IDs
+                ' 3 and 9, row 9 is read and row 3 is removed.
+                MySql = "SELECT Merce,Max(ID) FROM Materiale GROUP BY Merce ORDER BY Max(ID) DESC"
                 Dim cmdX2 As New OleDbCommand(MySql, Ocx)
                 Dim myReaderOc2 As OleDbDataReader = cmdX2.ExecuteReader
-                ' The loop runs once for each distinct Merce value, not once for each row.
+                ' The loop runs once for each distinct Merce value.
                 For x As Integer = 0 To NumRec - 1
                     myReaderOc2.Read()
                     MySql = "DELETE FROM Materiale WHERE Merce=? AND ID<>?"
