@@ -61,7 +61,7 @@ Public Class PartitaDoppiaEPrimaNota
             Dim conti As DataGridView = Casella(form, "DataGridView1")
             For Each riga As Integer In {0, 1}
                 conti.CurrentCell = conti.Rows(riga).Cells(1)
-                Fatture.Invoca(conti, "OnCellClick", New DataGridViewCellEventArgs(1, riga))
+                Solleva(conti, "OnCellClick", New DataGridViewCellEventArgs(1, riga))
                 Clic(form, "Button1") ' Modifica il conto scelto
                 scelti.Add(String.Join("/", {"ComboBox8", "ComboBox9"}.Select(Function(c) Casella(form, c).Text)))
             Next
