@@ -92,4 +92,24 @@ Public Class Schema
         Assert.AreEqual("2|5" & vbLf & "4|7", Sqlite("Database.mdb", "SELECT ID,Merce FROM Materiale ORDER BY ID"))
     End Sub
 
+    ' An open Sistema TS operation with no sale of its code and day, then one with a sale: the repair of the
+    ' upgrade leaves the first open and gives the second its sale's document.
+    <Test>
+    Public Sub AggiornaDBAssegnaLeOperazioniApertePureDopoUnaSenzaVendita()
+        For Each db As String In {"Database", "Upgrade"}
+            CreaDatabase(db)
+        Next
+        Dim timer As Timer = RispondiMessaggi(New List(Of String), DialogResult.No)
+        Using form As Standard.Principale = Modulo("Principale")
+            Casella(form, "TextBox5").Text = Application.StartupPath & "\Database.mdb"
+            form.AggiornaDB()
+            Sqlite("Database.mdb", "DROP TABLE TabFix2; INSERT INTO SistemaTSGestione (TipoDiOperazione,DataOperazione,CodiceFiscale,IDDocumento) VALUES " &
+                   "('I','2026-03-02 10:30:00','VRDLGU70A01H501X',0),('I','2026-03-03 11:00:00','RSSMRA80A01H501U',0); " &
+                   "INSERT INTO StoricoListaVendite (IDLista,DataLista,TesseraSanitaria) VALUES (7,'2026-03-03 00:00:00','RSSMRA80A01H501U')")
+            form.AggiornaDB()
+        End Using
+        timer.Stop()
+        Assert.AreEqual("0" & vbLf & "7", Sqlite("Database.mdb", "SELECT IDDocumento FROM SistemaTSGestione ORDER BY ID"))
+    End Sub
+
 End Class

@@ -473,11 +473,9 @@ Partial Public Class Principale
                     comando2.Parameters.Add("@DataLista", OleDb.OleDbType.Date).Value = lastDataOperazione.Date
                     rs2 = comando2.ExecuteReader
                     ' Only the first matching sale is read, and column 1 of StoricoListaVendite is
-                    ' taken as its document ID. If no sale matches, Read returns False and reading
-                    ' column 1 throws; since this runs inside the Catch block, that exception
-                    ' leaves the method, and the Finally below closes the connection.
-                    rs2.Read()
-                    lastIDDocumento = rs2(1)
+                    ' taken as its document ID. If no sale matches, the ID is 0 and the UPDATE
+                    ' below leaves the row open.
+                    If rs2.Read() Then lastIDDocumento = rs2(1) Else lastIDDocumento = 0
                     rs2.Close()
                     ' Here the full timestamp is used, not just the day. Every open 'I' row with
                     ' the same code and the same DataOperazione gets the same IDDocumento in one
