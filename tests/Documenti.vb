@@ -87,14 +87,18 @@ Public Class Documenti
 
     ' The note emitted with rows that carry a rate and a discount (stored as a fraction and an
     ' amount): 2 Montatura at 50,00 and 10%, then 1 Astuccio exempt, then 2 Lenti at 10,00 and 10%
-    ' less 0,50. Cancella DDT shows each row at its own rate and discount, and their sum as Tot.DDT.
+    ' less 0,50. Only the year and the month picked: Cancella DDT selects the month's first note and
+    ' shows each row at its own rate and discount, and their sum as Tot.DDT.
     Private Shared Sub CancellaDDTRighe(ByVal remota As Boolean)
         Prova(remota, Sub(principale, messaggi)
                           Emesso(principale, messaggi, "DDT", remota)
                           Leggi(remota, "UPDATE ContenutoDDT SET AliquotaIVA=0.1 WHERE Descrizione='Montatura';" &
                                 "INSERT INTO ContenutoDDT (Fattura,Descrizione,Un,Quantità,PrezzoUni,AliquotaIVA,Sconto,CODICE) SELECT Fattura,'Lenti',Un,2,10,0.1,0.5,CODICE FROM ContenutoDDT WHERE Descrizione='Astuccio';")
                           Premi(principale, "CancellaToolStripMenuItem")
-                          Dim ddt As Form = Carica(If(remota, "zDelDDT", "DelDDT"))
+                          Dim ddt As Form = Modulo(If(remota, "zDelDDT", "DelDDT"))
+                          Scegli(ddt, "ComboBox1", 0)
+                          Scegli(ddt, "ComboBox9", 0)
+                          Assert.AreEqual("1", CType(Casella(ddt, "ComboBox7"), ComboBox).Text)
                           Dim righe As DataGridView = Casella(ddt, "DataGridView1")
                           Assert.AreEqual({110.0, 5.0, 21.45}, righe.Rows.Cast(Of DataGridViewRow).Select(Function(r) CDbl(r.Cells(8).Value)).ToArray())
                           Assert.AreEqual(136.45, CDbl(CType(Casella(ddt, "DataGridView3"), DataGridView).Rows(0).Cells(1).Value), 0.001)
