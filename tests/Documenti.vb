@@ -456,6 +456,8 @@ Public Class Documenti
                               Casella(mail, "TextBox6").Text = "Ordine 1"
                               Clic(mail, "Button1")
                               AttendiLavoro(Casella(mail, "BackgroundWorker1"), 300)
+                              ' The mail is logged under the user who sent it.
+                              Assert.AreEqual(Casella(principale, "TextBox6").Text, Leggi(remota, "SELECT Utente FROM Operazioni WHERE Testo='Inviata Mail a ordini@lenti.example'"))
                           End Sub, DialogResult.No)
         Finally
             smtp.Kill()

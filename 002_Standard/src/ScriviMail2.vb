@@ -9,6 +9,9 @@ Public Class ScriviMail2
     Dim SMTP As String
     Dim StatoInternet As Integer
     Dim Connessione As Boolean
+    ' The user is read from Principale on the form's thread: BackgroundWorker1's thread has a
+    ' Principale of its own.
+    Dim Utente As String
     ''' <summary>
     ''' The connection string is built when the form instance is created, so Principale.TextBox5
     ''' must already hold the database path by then. The Jet 4.0 provider loads only in a 32-bit
@@ -248,6 +251,7 @@ Public Class ScriviMail2
         ' IsBusy stops a second send from being started on this instance while one is still
         ' running.
         If Not (Me.BackgroundWorker1.IsBusy) Then
+            Utente = Principale.TextBox6.Text
             Me.BackgroundWorker1.RunWorkerAsync()
             MsgBox("Inoltro mail..." & vbCr & "Attendere il messaggio di completamento.", vbInformation)
             Me.Hide()
@@ -285,7 +289,7 @@ Public Class ScriviMail2
             Dim oledbcomandinsert As OleDbCommand
             Dim adoinsert As OleDb.OleDbDataAdapter
 
-            strqueryins = Principale.TextBox6.Text
+            strqueryins = Utente
             ' Quotes are doubled because the INSERT below is built by concatenating SQL string
             ' literals.
             strqueryins = strqueryins.Replace("'", "''")

@@ -15,6 +15,9 @@ Public Class zScriviMail2
     Private Declare Function InternetGetConnectedState Lib "wininet.dll" (ByRef Description As Integer, ByVal ReservedValue As Integer) As Boolean
     Dim StatoInternet As Integer
     Dim Connessione As Boolean
+    ' The user is read from Principale on the form's thread: BackgroundWorker1's thread has a
+    ' Principale of its own.
+    Dim Utente As String
     Dim objConnectionLOC As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Principale.TextBox5.Text & ";Persist Security Info=False")
     Dim objConnection As New MySqlConnection("Data Source=" & Principale.TextBoxiIndirizzo.Text & ";Database=" & Principale.TextBoxiDatabase.Text & ";User=" & Principale.TextBoxiUser.Text & ";Password=" & Principale.TextBoxiPassword.Text & ";Connect Timeout=30;")
 
@@ -223,6 +226,7 @@ Public Class zScriviMail2
         ' notice and closed when the worker completes, which also reports a failed send.
         If BackgroundWorker1.IsBusy <> True Then
 
+            Utente = Principale.TextBox6.Text
             BackgroundWorker1.RunWorkerAsync()
             MsgBox("Inoltro mail..." & (Chr(13)) & "Attendere il messaggio di completamento.", MsgBoxStyle.Information)
             Me.Hide()
@@ -257,7 +261,7 @@ Public Class zScriviMail2
             Dim Txt_SQL As String
             Dim cmd As MySqlCommand
             Dim dbm As MySqlDataAdapter
-            Txt_SQL = Principale.TextBox6.Text
+            Txt_SQL = Utente
             TextBox1.Text = TextBox1.Text.Replace("'", "''")
             TextBox2.Text = TextBox2.Text.Replace("'", "''")
 
