@@ -290,7 +290,7 @@ avanti:
             For Each searchColumn In schemaTable.Columns
                 maxnumTot = maxnumTot + 1
             Next
-            ProgressBar1.Maximum = maxnumTot
+            Barra(Sub() ProgressBar1.Maximum = maxnumTot)
             Dim col(maxnumTot) As String
             Dim tyype(maxnumTot) As String
             schemaTable.Load(dataReader)
@@ -305,7 +305,7 @@ avanti:
             End If
             strsql = "create table " & NomeTabella & "OL" & IDRete & " (NomeLocale Text(255),"
             For i = 0 To maxnumTot - 1
-                ProgressBar1.Value = ProgressBar1.Value + 1
+                Barra(Sub() ProgressBar1.Value = ProgressBar1.Value + 1)
                 strcolonne = ""
                 If col(i) = "ID" Then
                     strcolonne = " Primary Key AUTO_INCREMENT"
@@ -326,20 +326,32 @@ avanti:
                 objConnection.Close()
             End If
         End Try
-        ProgressBar1.Value = ProgressBar1.Maximum
+        Barra(Sub() ProgressBar1.Value = ProgressBar1.Maximum)
         ' Back to the percent scale DoWork reports on (the columns above may be fewer than 50).
-        ProgressBar1.Maximum = 100
+        Barra(Sub() ProgressBar1.Maximum = 100)
+    End Sub
+
+    ''' <summary>
+    ''' Sets a progress bar, or closes the form, from the worker on the form's thread. Once the form
+    ''' is closed the bars are left alone and the work goes on.
+    ''' </summary>
+    Private Sub Barra(ByVal azione As MethodInvoker)
+        Try
+            If Not Me.IsDisposed Then Me.Invoke(azione)
+        Catch ex As ObjectDisposedException
+        Catch ex As InvalidOperationException
+        End Try
     End Sub
 
     Private Sub BackgroundWorker1_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker1.DoWork
-        ProgressBar1.Maximum = 100
-        ProgressBar1.Value = 0
+        Barra(Sub() ProgressBar1.Maximum = 100)
+        Barra(Sub() ProgressBar1.Value = 0)
         ProvaCreaROL("Table20")
-        ProgressBar1.Value = 10
+        Barra(Sub() ProgressBar1.Value = 10)
         ProvaCreaAOL("Anagrafica")
         ProvaCreaAOL("Scheda21Punti")
 
-        ProgressBar1.Value = 20
+        Barra(Sub() ProgressBar1.Value = 20)
         ProvaCreaAOL("ProvaLAC1")
         ProvaCreaAOL("ProvaLAC2")
         ProvaCreaAOL("ProvaLAC3")
@@ -347,47 +359,47 @@ avanti:
         ProvaCreaAOL("ProvaLAC5")
         ProvaCreaAOL("ProvaLAC6")
 
-        ProgressBar1.Value = 30
+        Barra(Sub() ProgressBar1.Value = 30)
         ProvaCreaAOL("LentineScheda")
 
 
-        ProgressBar1.Value = 35
+        Barra(Sub() ProgressBar1.Value = 35)
         ProvaCreaAOL("Visite")
 
 
-        ProgressBar1.Value = 40
+        Barra(Sub() ProgressBar1.Value = 40)
         ProvaCreaAOL("Occhiali")
         ProvaCreaAOL("Montature")
 
 
-        ProgressBar1.Value = 50
+        Barra(Sub() ProgressBar1.Value = 50)
         ProvaCreaAOL("LentiOcchialiDX")
         ProvaCreaAOL("LentiOcchialiSX")
 
 
-        ProgressBar1.Value = 60
+        Barra(Sub() ProgressBar1.Value = 60)
         ProvaCreaAOL("DettaglioMontatura")
 
 
-        ProgressBar1.Value = 70
+        Barra(Sub() ProgressBar1.Value = 70)
         ProvaCreaAOL("DettaglioLenteDX")
         ProvaCreaAOL("DettaglioLenteSX")
 
 
-        ProgressBar1.Value = 80
+        Barra(Sub() ProgressBar1.Value = 80)
         ProvaCreaAOL("Privacy")
 
 
-        ProgressBar1.Value = 85
+        Barra(Sub() ProgressBar1.Value = 85)
         ProvaCreaAOL("TessereFidelity")
 
 
-        ProgressBar1.Value = 90
+        Barra(Sub() ProgressBar1.Value = 90)
         ProvaCreaCaricoOL("CaricoPerRemoto")
 
-        ProgressBar1.Value = 100
+        Barra(Sub() ProgressBar1.Value = 100)
         SincronizzaCaricoPerRemoto()
-        Me.Close()
+        Barra(AddressOf Me.Close)
     End Sub
     Private Sub ProvaCreaAOL(ByVal NomeTabella As String)
         Dim strcolonne As String = ""
@@ -540,9 +552,9 @@ avanti:
         End Try
     End Sub
     Private Sub SincronizzaCaricoPerRemoto()
-        ProgressBar2.Minimum = 0
-        ProgressBar2.Maximum = 100
-        ProgressBar2.Value = 0
+        Barra(Sub() ProgressBar2.Minimum = 0)
+        Barra(Sub() ProgressBar2.Maximum = 100)
+        Barra(Sub() ProgressBar2.Value = 0)
         Dim objConnection20Remoto As New MySqlConnection(StringaRete)
         If objConnection2.State = ConnectionState.Closed Then
             objConnection2.Open()
@@ -556,14 +568,14 @@ avanti:
         Dim num As Int32 = DataReader.Item(0)
         DataReader.Close()
         If num > 0 Then
-            ProgressBar2.Maximum = num
+            Barra(Sub() ProgressBar2.Maximum = num)
             strsql = "SELECT * FROM CaricoPerRemotoOL" & IDRete & " WHERE Destinazione=@Destinazione AND DownloadOL='0' AND Conferma='1'"
             Dim comandoLista As New MySqlCommand(strsql, objConnection2)
             comandoLista.Parameters.AddWithValue("@Destinazione", NomeLocale)
             Dim DataReader1 As MySqlDataReader = comandoLista.ExecuteReader()
             For cc = 0 To num - 1
                 DataReader1.Read()
-                ProgressBar2.Value = ProgressBar2.Value + 1
+                Barra(Sub() ProgressBar2.Value = ProgressBar2.Value + 1)
                 Dim column(3) As String
                 column(0) = ""
                 column(1) = ""
@@ -705,7 +717,7 @@ avanti:
             Next
             DataReader1.Close()
         Else
-            ProgressBar2.Value = 100
+            Barra(Sub() ProgressBar2.Value = 100)
         End If
     End Sub
     Public Function DataFormatoMySql(ByVal DataIn As Date)
