@@ -475,6 +475,7 @@ Partial Public Class SistemaTSRegistratoreCassa
         Testo = Testo.Replace("</tipoSpesa>", "</tipoSpesa>" + vbCrLf)
         Testo = Testo.Replace("</importo>", "</importo>" + vbCrLf)
         Testo = Testo.Replace("<documentoSpesa>", "<documentoSpesa>" + vbCrLf)
+        Testo = Testo.Replace("</documentoSpesa>", "</documentoSpesa>" + vbCrLf)
         Return Testo
 
     End Function

@@ -121,13 +121,11 @@ Partial Public Class SistemaTSRegistratoreCassa
                         CodiceFiscale = RigaTestoTempST.Replace("<cfCittadino>", "").Replace("</cfCittadino>", "").Replace(" ", "").Replace(vbTab, "")
 
                     End If
-                    ' A document is stored as soon as all four fields are set. The state then
-                    ' returns to "NO", so later lines of that document, including further
-                    ' <importo> lines, are ignored. The amount passed is the last <importo> read
-                    ' before that point.
-                    If (Not NumeroScontrino = "") And (Not CodiceFiscale = "") And (Not NumeroFiscale = "") And (Not Importo = "") Then
+                    ' A document is stored when it closes with all four fields set. The state then
+                    ' returns to "NO". The amount passed is the sum of all its <importo> lines.
+                    If RigaTestoTempST.Contains("</documentoSpesa>") And (Not NumeroScontrino = "") And (Not CodiceFiscale = "") And (Not NumeroFiscale = "") And (Not Importo = "") Then
 
-                        InserisciScontrinodaFile(CodiceFiscale.ToUpper, NumeroScontrino, NumeroFiscale, Importo, DataScontrino)
+                        InserisciScontrinodaFile(CodiceFiscale.ToUpper, NumeroScontrino, NumeroFiscale, ImportoTotale, DataScontrino)
 
                         CodiceFiscale = ""
                         NumeroFiscale = ""
