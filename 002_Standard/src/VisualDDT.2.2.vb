@@ -245,6 +245,7 @@ sbagliatoproprio:
             Dim lettore1 As OleDbDataReader = comando1.ExecuteReader
             ' The loop reads exactly Max rows, so it relies on the earlier count still matching
             ' the table when this query runs.
+            ReDim CLIENTE(Max - 1)
             For i = 0 To Max - 1
                 lettore1.Read()
                 ' Display rules: with both RagioneSociale and Cognome it shows "RagioneSociale

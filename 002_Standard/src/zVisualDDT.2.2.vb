@@ -227,6 +227,7 @@ err_control:
             objcommand2 = New MySqlCommand(strSQL, objConnection)
             mydata2 = objcommand2.ExecuteReader
             Dim I As Integer
+            ReDim CLIENTE(RecCount - 1)
             For I = 0 To RecCount - 1
                 mydata2.Read()
                 If (mydata2(1)).ToString <> "" And (mydata2(2)).ToString <> "" Then

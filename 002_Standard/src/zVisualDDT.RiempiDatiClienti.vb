@@ -5,8 +5,8 @@ Partial Public Class zVisualDDT
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
-    ''' Each entry holds the supplier ID for the ComboBox8 item at the same index. It must already
-    ''' have at least as many elements as Fornitori has rows, because this class never resizes it.
+    ''' Each entry holds the supplier ID for the ComboBox8 item at the same index. riempicomboclienti
+    ''' sizes it to the number of rows in Fornitori before filling it.
     ''' </summary>
     Private CLIENTE() As Integer
     Dim NumeroRighe As Integer, NumPagine As Integer
@@ -58,6 +58,7 @@ Partial Public Class zVisualDDT
             objReader = objCommand.ExecuteReader()
             ' This loop reads exactly the number of rows counted above. If rows are added or
             ' removed between the two queries, the loop and the data will disagree.
+            ReDim CLIENTE(num - 1)
             For i = 0 To num - 1
                 objReader.Read()
                 ' Company name and surname both set gives "Name (Surname FirstName)". Only a
