@@ -63,7 +63,7 @@ Partial Public Class SistemaTSRegistratoreCassa
             MsgBox("Prima di poter procedere si devono inserirei propri Dati relativi al Sistema TS.")
             If Principale.TextBoxiAccount.Text = "0" Then
                 ' The owner-data form opens only when TextBoxiAccount reads "0". Closing it
-                ' first makes it show again as a child of this form.
+                ' first makes it show again as a child of Principale.
                 SistemaTSdati.Close()
                 SistemaTSdati.MdiParent = Principale
                 SistemaTSdati.Show()
