@@ -81,6 +81,29 @@ Public Class Vendite
         Assert.AreEqual("Rossi|Montatura|1", Sqlite("Database.mdb", "SELECT Cognome,Descrizione,Quantità FROM ClienteRicevutaFiscale JOIN ContenutoRicevutaFiscale ON ContenutoRicevutaFiscale.Fattura=ClienteRicevutaFiscale.Fattura"))
     End Sub
 
+    ' Vendita: the frame, unloaded on 10 February, 10 March and 10 April, found by its barcode, then
+    ' 1 April picked as the sale's date: the date goes back once, to 10 March, the last unload before it.
+    <Test>
+    Public Sub VenditaDataPrimaDiUnoScaricoTornaAllUltimoScaricoPrecedente()
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Try
+            Sqlite("Database.mdb", DatiSocietari & DueClienti & DueMerci & "INSERT INTO Movimenti (Merce,Data,Tipologia,Quantita,Magazzino1,Magazzino2) VALUES " &
+                   "(1,'2025-02-10 00:00:00','SCARICO',1,1,1),(1,'2025-03-10 00:00:00','SCARICO',1,1,1),(1,'2025-04-10 00:00:00','SCARICO',1,1,1);")
+            Premi(principale, "ToolStripMenuItem22")
+            Dim form As Form = Modulo("Vendita")
+            Attendi(Function() form.Visible)
+            Casella(form, "TextBox1").Text = "8000000000019"
+            Dim data As DateTimePicker = Casella(form, "DateTimePicker1")
+            data.Value = New Date(2025, 4, 1)
+            Assert.AreEqual(New Date(2025, 3, 10), data.Value.Date, String.Join(" / ", messaggi))
+            StringAssert.StartsWith("Ultima data valevole 10/03/2025", Casella(form, "Label16").Text)
+        Finally
+            Esci(principale)
+        End Try
+        Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
+    End Sub
+
     ' Situazioni Vendite: today's sales of the shop searched (two, with their totals by payment), the
     ' first picked and changed (one frame instead of two, paid by card) with MODIFICA: the sale, the
     ' stock and the client's fidelity points follow.

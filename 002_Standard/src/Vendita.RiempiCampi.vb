@@ -232,13 +232,17 @@ Partial Public Class Vendita
                         Dim mydate = myReader4(0)
                         myReader4.Close()
 
+                        RemoveHandler DateTimePicker1.ValueChanged, AddressOf DateTimePicker1_ValueChanged
                         DateTimePicker1.Value = mydate
+                        AddHandler DateTimePicker1.ValueChanged, AddressOf DateTimePicker1_ValueChanged
                         Label16.Text = "Ultima data valevole " & mydate
                         Label16.Visible = True
 
                     Else
                         ' With no earlier outgoing movement, the picker falls back to today.
+                        RemoveHandler DateTimePicker1.ValueChanged, AddressOf DateTimePicker1_ValueChanged
                         DateTimePicker1.Value = Date.Today.Date
+                        AddHandler DateTimePicker1.ValueChanged, AddressOf DateTimePicker1_ValueChanged
                         Label16.Text = "Ultima data valevole " & Date.Today.Date
                         Label16.Visible = True
                     End If
