@@ -108,7 +108,7 @@ Partial Public Class VisualRicevutaFiscale
             '''''''''''''''''' UPDATE PER CL ''''''''''''''''''
 
             'serve a sapere se la persona c'è ancora sul database
-            strSQL = "SELECT count(*) FROM Anagrafica WHERE ID=" & CLIENTE(ComboBox1.SelectedIndex) & ""
+            strSQL = "SELECT count(*) FROM Anagrafica WHERE ID=" & CLIENTE(ComboBox8.SelectedIndex) & ""
             cmdcont = New OleDb.OleDbCommand(strSQL, objConnection)
             lettore2 = cmdcont.ExecuteReader()
 
@@ -119,7 +119,7 @@ Partial Public Class VisualRicevutaFiscale
             ' form.
             If lettore2(0) = 1 Then
 
-                strSQL = "SELECT * FROM Anagrafica WHERE ID=" & CLIENTE(ComboBox1.SelectedIndex) & ""
+                strSQL = "SELECT * FROM Anagrafica WHERE ID=" & CLIENTE(ComboBox8.SelectedIndex) & ""
                 CMD1 = New OleDb.OleDbCommand(strSQL, objConnection)
                 dataReader = CMD1.ExecuteReader
                 ' Columns are read by position, including 11 for Stato and 31 for Prov, so the

@@ -96,7 +96,7 @@ Partial Public Class zVisualRicevutaFiscale
         dac1.Parameters.AddWithValue("@fattura", id)
         Dim da1 As MySqlDataAdapter = dac1.ExecuteScalar
 
-        Sql = "SELECT count(*) FROM Anagrafica WHERE ID=" & CLIENTE(ComboBox1.SelectedIndex) & ""
+        Sql = "SELECT count(*) FROM Anagrafica WHERE ID=" & CLIENTE(ComboBox8.SelectedIndex) & ""
         Dim objCount As MySqlCommand = New MySqlCommand(Sql, objConnection)
         Dim drCount As MySqlDataReader
         drCount = objCount.ExecuteReader
@@ -107,7 +107,7 @@ Partial Public Class zVisualRicevutaFiscale
         ' Anagrafica. Otherwise the fields shown on the form are saved instead.
         If conta = 1 Then
 
-            Sql = "SELECT * FROM Anagrafica WHERE ID=" & CLIENTE(ComboBox1.SelectedIndex) & ""
+            Sql = "SELECT * FROM Anagrafica WHERE ID=" & CLIENTE(ComboBox8.SelectedIndex) & ""
             Dim dac2 As MySqlCommand = New MySqlCommand(Sql, objConnection)
             Dim dr2 As MySqlDataReader
             dr2 = dac2.ExecuteReader()
