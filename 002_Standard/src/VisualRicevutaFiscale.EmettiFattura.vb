@@ -355,9 +355,9 @@ Partial Public Class VisualRicevutaFiscale
 
             'LEGGO I DATI
             DESCRIZIONE = DataGridView1.Rows(y).Cells(3).Value
-            Codice = DataGridView1.Rows(y).Cells(0).Value
-            UM = DataGridView1.Rows(y).Cells(1).Value   'unità di misura
-            QUANTITA = DataGridView1.Rows(y).Cells(2).Value  'quantità
+            Codice = DataGridView1.Rows(y).Cells(0).Value   'unità di misura
+            UM = DataGridView1.Rows(y).Cells(1).Value   'quantità
+            QUANTITA = DataGridView1.Rows(y).Cells(2).Value  'codice
             PrezzoVendita = DataGridView1.Rows(y).Cells(4).Value  'prezzo
             Aliquotaa = DataGridView1.Rows(y).Cells(6).Value    'aliquota
             SconTo = DataGridView1.Rows(y).Cells(7).Value  'sconto
