@@ -118,13 +118,12 @@ Partial Public Class SchedaPaziente
         TextBoxAUT_Asse_Cicloplegia_OS.Text = objReader1.Item(90)
         TextBoxCHE_K1_OD.Text = objReader1.Item(91)
         TextBoxCHE_K2_OD.Text = objReader1.Item(92)
-        ' The left-eye keratometry boxes read columns 91 and 92, the same columns as the right eye
-        ' just above.
-        TextBoxCHE_K1_OS.Text = objReader1.Item(91)
-        TextBoxCHE_K2_OS.Text = objReader1.Item(92)
-        ' The notes and DP come last, at 93 and 94, after the keratometry columns.
-        TextBoxNote_Refrazione.Text = objReader1.Item(93)
-        TextBoxRefDP.Text = objReader1.Item(94)
+        ' The left-eye keratometry boxes read columns 93 and 94, just after the right eye's.
+        TextBoxCHE_K1_OS.Text = objReader1.Item(93)
+        TextBoxCHE_K2_OS.Text = objReader1.Item(94)
+        ' The notes and DP come last, at 95 and 96, after the keratometry columns.
+        TextBoxNote_Refrazione.Text = objReader1.Item(95)
+        TextBoxRefDP.Text = objReader1.Item(96)
         Finally
         objReader1.Close()
         ' The connection is closed on exit even if it was already open when the method was called.
