@@ -98,6 +98,36 @@ Public Class OculistaSchedaPaziente
         Assert.AreEqual("Esotropia|S|Esotropia di 10 diottrie", Sqlite("Database.mdb", "SELECT Descrizione,Campo_Cover_Test_CK,Testo_Cover_Test FROM OC_Patologie"))
     End Sub
 
+    ' The birth date of 1 May shown as 1 May, and 3 April chosen saved as 3 April; a refraction
+    ' saved with the right eye's auto-refraction, both eyes' keratometry, a note and the DP, then
+    ' saved again as shown (Salva Modifiche), keeps each value in its own column.
+    <Test>
+    Public Sub SchedaPazienteDataDiNascitaERefrazioneModificata()
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = Accedi(messaggi)
+        Dim mostrata As Date
+        Try
+            Dim scheda As Form = ApriScheda(principale)
+            Dim nascita As DateTimePicker = Casella(scheda, "DateTimePicker1")
+            mostrata = nascita.Value.Date
+            nascita.Value = New Date(1980, 4, 3)
+            Premi(scheda, "Button2")
+            Premi(scheda, "Button3")
+            Casella(scheda, "TextBoxAUT_Sfera_Miosi_OD").Text = "-1.00"
+            Casella(scheda, "TextBoxCHE_K1_OD").Text = "7.80"
+            Casella(scheda, "TextBoxCHE_K1_OS").Text = "7.90"
+            Casella(scheda, "TextBoxNote_Refrazione").Text = "Lieve miopia"
+            Casella(scheda, "TextBoxRefDP").Text = "62"
+            Premi(scheda, "Button4")
+            Premi(scheda, "Button5")
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual(New Date(1970, 5, 1), mostrata)
+        Assert.AreEqual("1980-04-03", Sqlite("Database.mdb", "SELECT substr(DataNascita,1,10) FROM Anagrafica"))
+        Assert.AreEqual("-1.00|0.00|7.80|7.90|Lieve miopia|62", Sqlite("Database.mdb", "SELECT AUT_Sfera_Miosi_OD,AUT_Sfera_Miosi_OS,CHE_K1_OD,CHE_K1_OS,Nota1,DP FROM OC_Refrazione"))
+    End Sub
+
     ' A patient in the register, the Oculista menu shown at the next start (option MenuOculista
     ' "Entrambe"), Anagrafica Pazienti opened from it and the patient's card by a double click.
     Private Shared Function ApriScheda(ByRef principale As Form) As Form

@@ -109,11 +109,9 @@ Partial Public Class SchedaPaziente
         Me.TextBox2.Text = objReader.Item(3).ToString
         Me.TextBox3.Text = objReader.Item(12).ToString
         Dim d As Date = objReader.Item(5)
-        ' Rebuilds the date as month/day/year text and parses it with the current culture. For 3
-        ' April 2020 the text is "4/3/2020", which a day-first culture reads as 4 March 2020. For
-        ' 25 April 2020 the text "4/25/2020" fails on a day-first culture, so the stored date d is
-        ' used unchanged.
-        Dim dstring As String = d.Month & "/" & d.Day & "/" & d.Year
+        ' Rebuilds the date as text in the current culture and parses it with the same culture, so
+        ' 3 April 2020 comes back as 3 April 2020 whatever the culture's order of day and month.
+        Dim dstring As String = d.ToString
         Dim data As Date
         If Date.TryParse(dstring, data) Then
             Me.DateTimePicker1.Value = data
@@ -217,9 +215,8 @@ Partial Public Class SchedaPaziente
         If (objConnection.State = ConnectionState.Closed) Then
             objConnection.Open()
         End If
-        ' The birth date is sent as month/day/year text, the same layout that the load step
-        ' rebuilds.
-        Dim Datanascita As String = DateTimePicker1.Value.Date.Month & "/" & DateTimePicker1.Value.Date.Day & "/" & DateTimePicker1.Value.Date.Year
+        ' The birth date is sent as a date, so no culture reads its day and month the wrong way.
+        Dim Datanascita As Date = DateTimePicker1.Value.Date
         userSearch = "UPDATE Anagrafica " & _
                     "SET Cognome=?," & _
                         "Nome=?," & _
