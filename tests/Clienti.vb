@@ -453,19 +453,23 @@ Public Class Clienti
     ' The client card's prints, and the client's payments and work in progress.
     Private Shared Sub SchedaStampe(ByVal remota As Boolean)
         Dim z As String = If(remota, "z", "")
+        Dim pdf As String()
         Dim messaggi As New List(Of String)
         Dim principale As Form = Accedi(messaggi)
         Try
             If remota Then PassaAMySql(principale)
             Archivio(remota, "INSERT INTO DatiFatture (ID,Nome,Via,N,CAP,Citta,Stato,Piva,CF,Reg,Logo) VALUES (0,'Ottica Sole','Via Roma','1','50100','Firenze','Italia','01234567890','','','')")
             Archivio(remota, "INSERT INTO Anagrafica (RagioneSociale,Cognome,Nome,DataNascita,DomCitta,Tel2) VALUES ('','Rossi','Maria','1970-05-01 00:00:00','Firenze','055123')")
+            ' Resident in Prato, living in Florence: the card prints each address with its own
+            ' province and postal code.
+            Archivio(remota, "UPDATE Anagrafica SET ResCitta='Prato',ResProvincia='PO',ResCap='59100',DomProvincia='FI',DomCap='50100'")
             Dim scheda As Form = ApriScheda(principale, remota)
             Premi(scheda, "Button11")
             Premi(scheda, "Button3")
             ' Each print as the card opens it: the visit, the card, the 93/42 conformity of the
             ' glasses and of the contact lenses, a letter, the privacy consent (answered Yes), the
             ' contact lens card.
-            StampaInPDF(Sub()
+            pdf = StampaInPDF(Sub()
                             For Each voce As String() In {New String() {"Button21", "Stampavisite"}, New String() {"Button22", z & "StampaSchedaCliente"},
                                                           New String() {"Button23", z & "StampaConformita"}, New String() {"Button52", "StampaconformitaLAC"}}
                                 Premi(scheda, voce(0))
@@ -488,6 +492,9 @@ Public Class Clienti
             Esci(principale)
         End Try
         Assert.AreEqual("1", Archivio(remota, "SELECT count(*) FROM Privacy"))
+        Dim carta As String = pdf.Select(AddressOf TestoPdf).Single(Function(t) t.Contains("DOMICILIATO IN"))
+        StringAssert.Contains("Prato (PO) CAP 59100", carta)
+        StringAssert.Contains("Firenze (FI) CAP 50100", carta)
         Assert.IsFalse(File.Exists(Path.Combine(Application.StartupPath, "Error.log")), "Error.log")
     End Sub
 

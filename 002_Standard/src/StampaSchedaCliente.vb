@@ -198,7 +198,7 @@ Public Class StampaSchedaCliente
         riga = "RESIDENTE IN: Via " & tabella_anagrafica(8).ToString & " N°" & tabella_anagrafica(9).ToString & " - " & tabella_anagrafica(7).ToString & " (" & tabella_anagrafica(31).ToString & ") CAP " & tabella_anagrafica(10).ToString
         e.Graphics.DrawString(riga, Testata_Font, Brushes.Black, 60, 180)
 
-        riga = "DOMICILIATO IN: Via " & tabella_anagrafica(13).ToString & " N°" & tabella_anagrafica(14).ToString & " - " & tabella_anagrafica(12).ToString & " (" & tabella_anagrafica(31).ToString & ") CAP " & tabella_anagrafica(10).ToString
+        riga = "DOMICILIATO IN: Via " & tabella_anagrafica(13).ToString & " N°" & tabella_anagrafica(14).ToString & " - " & tabella_anagrafica(12).ToString & " (" & tabella_anagrafica(32).ToString & ") CAP " & tabella_anagrafica(15).ToString
         e.Graphics.DrawString(riga, Testata_Font, Brushes.Black, 60, 200)
 
         riga = "TELEFONO " & tabella_anagrafica(20).ToString & " - " & tabella_anagrafica(21).ToString

@@ -171,7 +171,7 @@ Public Class zStampaSchedaCliente
             'Dati RESIDENZA E DOMICILIO
             dati = "RESIDENTE IN: Via " & DR_Anagrafica(8).ToString & " N°" & DR_Anagrafica(9).ToString & " - " & DR_Anagrafica(7).ToString & " (" & DR_Anagrafica(31).ToString & ") CAP " & DR_Anagrafica(10).ToString
             e.Graphics.DrawString(dati, FontCorriereGrassetto, Brushes.Black, 60, 160 + 20)
-            dati = "DOMICILIATO IN: Via " & DR_Anagrafica(13).ToString & " N°" & DR_Anagrafica(14).ToString & " - " & DR_Anagrafica(12).ToString & " (" & DR_Anagrafica(31).ToString & ") CAP " & DR_Anagrafica(10).ToString
+            dati = "DOMICILIATO IN: Via " & DR_Anagrafica(13).ToString & " N°" & DR_Anagrafica(14).ToString & " - " & DR_Anagrafica(12).ToString & " (" & DR_Anagrafica(32).ToString & ") CAP " & DR_Anagrafica(15).ToString
             e.Graphics.DrawString(dati, FontCorriereGrassetto, Brushes.Black, 60, 160 + 40)
 
             'DATI TELEFONO, FAX, CELLULARE, E-MAIL
