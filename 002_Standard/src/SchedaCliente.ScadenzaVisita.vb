@@ -167,6 +167,7 @@ Errore:
     ''' The note text goes into Nota1..Nota4.
     ''' </summary>
     Private Sub salvavisitainscadenze()
+        On Error GoTo Errore
 
         Dim dataVisita(3) As String
         dataVisita(0) = ""
@@ -251,6 +252,7 @@ Errore:
             objConnection.Close()
         End If
 
+Errore:
         If (Err.Number <> 0) Then
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & vbCrLf & "Contattare il Fornitore del Software per segnalare l'errore.")
             Dim MyFile As String
