@@ -17,10 +17,7 @@ Public Class SistemaTSRegistratoreDiCassa
         Try
             Dim cassa As Form = Importa(principale, dialoghi)
             StringAssert.StartsWith("Totale Scontrini Inseriti  : 2", messaggi.LastOrDefault())
-            CType(Casella(cassa, "NumericUpDown7"), NumericUpDown).Value = 49.75D
-            CType(Casella(cassa, "Button25"), Button).PerformClick() ' CERCA / AGGIORNA ELENCO
-            Assert.AreEqual("Documenti trovati : 1", messaggi.Last())
-            Assert.AreEqual("21", CType(Casella(cassa, "DataGridView6"), DataGridView).Rows(0).Cells(3).Value.ToString())
+            CercaIl21(cassa, messaggi)
         Finally
             If dialoghi IsNot Nothing Then dialoghi.Stop()
             Esci(principale)
@@ -43,10 +40,7 @@ Public Class SistemaTSRegistratoreDiCassa
         Try
             Dim cassa As Form = Importa(principale, dialoghi, "RadioButton26", xml) ' XML Multiplo
             StringAssert.StartsWith("Totale Scontrini Inseriti  : 1", messaggi.LastOrDefault())
-            CType(Casella(cassa, "NumericUpDown7"), NumericUpDown).Value = 49.75D
-            CType(Casella(cassa, "Button25"), Button).PerformClick() ' CERCA / AGGIORNA ELENCO
-            Assert.AreEqual("Documenti trovati : 1", messaggi.Last())
-            Assert.AreEqual("21", CType(Casella(cassa, "DataGridView6"), DataGridView).Rows(0).Cells(3).Value.ToString())
+            CercaIl21(cassa, messaggi)
         Finally
             If dialoghi IsNot Nothing Then dialoghi.Stop()
             Esci(principale)
@@ -73,6 +67,14 @@ Public Class SistemaTSRegistratoreDiCassa
             servizio.Kill()
         End Try
         Assert.AreEqual("21|1|" & vbLf & "22|1|", Sqlite("Database.mdb", "SELECT NumeroDocumento,Protocollo<>'',CodEsito FROM StoricoTempNettuna700 ORDER BY NumeroDocumento"))
+    End Sub
+
+    ' CERCA with the amount 49,75: one document, receipt 21.
+    Private Shared Sub CercaIl21(ByVal cassa As Form, ByVal messaggi As List(Of String))
+        CType(Casella(cassa, "NumericUpDown7"), NumericUpDown).Value = 49.75D
+        CType(Casella(cassa, "Button25"), Button).PerformClick() ' CERCA / AGGIORNA ELENCO
+        Assert.AreEqual("Documenti trovati : 1", messaggi.Last())
+        Assert.AreEqual("21", CType(Casella(cassa, "DataGridView6"), DataGridView).Rows(0).Cells(3).Value.ToString())
     End Sub
 
     ' The owner's data saved, the form opened from its menu item, Nettuna 700 chosen (or the

@@ -332,15 +332,11 @@ avanti:
     End Sub
 
     ''' <summary>
-    ''' Sets a progress bar, or closes the form, from the worker on the form's thread. Once the form
-    ''' is closed the bars are left alone and the work goes on.
+    ''' Sets a progress bar, or closes the form, from the worker on the form's thread, as
+    ''' SincronizzaROL does.
     ''' </summary>
     Private Sub Barra(ByVal azione As MethodInvoker)
-        Try
-            If Not Me.IsDisposed Then Me.Invoke(azione)
-        Catch ex As ObjectDisposedException
-        Catch ex As InvalidOperationException
-        End Try
+        SincronizzaROL.Barra(Me, azione)
     End Sub
 
     Private Sub BackgroundWorker1_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker1.DoWork

@@ -62,8 +62,11 @@ Public Class SincronizzaROL
     ''' are left alone and the work goes on.
     ''' </summary>
     Private Sub Barra(ByVal azione As MethodInvoker)
+        Barra(Me, azione)
+    End Sub
+    Friend Shared Sub Barra(ByVal modulo As Form, ByVal azione As MethodInvoker)
         Try
-            If Not Me.IsDisposed Then Me.Invoke(azione)
+            If Not modulo.IsDisposed Then modulo.Invoke(azione)
         Catch ex As ObjectDisposedException
         Catch ex As InvalidOperationException
         End Try
