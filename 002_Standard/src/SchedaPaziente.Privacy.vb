@@ -109,15 +109,7 @@ Partial Public Class SchedaPaziente
         Me.TextBox2.Text = objReader.Item(3).ToString
         Me.TextBox3.Text = objReader.Item(12).ToString
         Dim d As Date = objReader.Item(5)
-        ' Rebuilds the date as text in the current culture and parses it with the same culture, so
-        ' 3 April 2020 comes back as 3 April 2020 whatever the culture's order of day and month.
-        Dim dstring As String = d.ToString
-        Dim data As Date
-        If Date.TryParse(dstring, data) Then
-            Me.DateTimePicker1.Value = data
-        Else
-            Me.DateTimePicker1.Value = d
-        End If
+        Me.DateTimePicker1.Value = d
         Me.TextBox5.Text = objReader.Item(21).ToString
         Me.TextBox6.Text = objReader.Item(24).ToString
         Me.TextBox7.Text = objReader.Item(4).ToString
