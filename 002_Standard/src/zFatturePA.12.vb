@@ -21,7 +21,7 @@ Partial Public Class zFatturePA
         Dim strSQL As String
         Dim dtrDocumento As MySqlDataReader
         Dim objCommandDB As MySqlCommand
-        Dim dtrCommandDB As MySqlDataReader
+        Dim dtrCommandDB As DataTableReader
         Dim intDocumento As Integer
         Dim intControlloCP As Integer = 0
         Dim intControlloCT As Integer
@@ -55,7 +55,9 @@ Partial Public Class zFatturePA
             strSQL = "SELECT * FROM FattureElettroniche WHERE DOC=" & intDocumento & ""
             objCommandDB = New MySqlCommand(strSQL, objConnection)
 
-            dtrCommandDB = objCommandDB.ExecuteReader()
+            ' The bodies are read whole first: the loop runs its queries on the same connection.
+            Dim TabFatture As New DataTable : TabFatture.Load(objCommandDB.ExecuteReader())
+            dtrCommandDB = TabFatture.CreateDataReader()
 
             ' The Read result is ignored, so the loop trusts intNumBeni. For example, a document
             ' with 3 saved bodies runs 3 passes and adds 3 rows to DataGridView1.
@@ -1204,8 +1206,8 @@ Partial Public Class zFatturePA
             Next
 
 
-            ' The outer reader is closed only after every body has been processed. The inner
-            ' readers are each closed before the next query starts.
+            ' The outer reader, over the bodies already read, is closed after every body has been
+            ' processed. The inner readers are each closed before the next query starts.
             dtrCommandDB.Close()
 
         End If
