@@ -122,7 +122,7 @@ Partial Public Class zInsOrdinazione
 
             Double.TryParse(TextBox12.Text, _PrezzoTemp)
             _PrezzoTemp = Math.Round((_PrezzoTemp), 3, MidpointRounding.AwayFromZero)
-            _PrezzoTemp = (_PrezzoTemp).ToString & _virgola
+            _PrezzoTemp = (_PrezzoTemp).ToString
             ' Without a discount, the total is the unit price plus VAT, rounded and then
             ' multiplied by the quantity. For price 10, rate 22 and quantity 3: 12.2*3 = 36.6.
             DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(8).Value = Math.Round(Math.Round((_PrezzoTemp + (DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(4).Value * (DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(6).Value / 100))) - DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(7).Value, 2, MidpointRounding.AwayFromZero) * DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(1).Value, 2, MidpointRounding.AwayFromZero)
