@@ -158,14 +158,14 @@ Partial Public Class ModDDT
 
         ' Trasferiamo il cliente che era indicato. 
         ' ---------------------------------------- 
-        inserisci1 = New OleDbCommand("SELECT count(*) FROM Fornitori WHERE ID=" & CLIENTE(ComboBox1.SelectedIndex) & "", objConnection)
+        inserisci1 = New OleDbCommand("SELECT count(*) FROM Fornitori WHERE ID=" & CLIENTE(ComboBox8.SelectedIndex) & "", objConnection)
         cercaclienti = inserisci1.ExecuteReader
         cercaclienti.Read()
         Dim contaclienti As Object = cercaclienti(0)
         cercaclienti.Close()
         If contaclienti = 1 And CheckBox2.Checked = True Then
 
-            inserisci1 = New OleDbCommand("SELECT * FROM Fornitori WHERE ID=" & CLIENTE(ComboBox1.SelectedIndex) & "", objConnection)
+            inserisci1 = New OleDbCommand("SELECT * FROM Fornitori WHERE ID=" & CLIENTE(ComboBox8.SelectedIndex) & "", objConnection)
             ricevi = inserisci1.ExecuteReader
             ricevi.Read()
             fornitore = ricevi(1).ToString()

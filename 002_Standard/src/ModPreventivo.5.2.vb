@@ -134,12 +134,12 @@ gestore:
         & intestazione & "',Logo='" & logo & "' WHERE Fattura=" & Cod & ""
         oCmd5 = New OleDbCommand(str_sql, objConnection)
         daCliente = CType(oCmd5.ExecuteScalar(), OleDbDataAdapter)
-        str_sql = "SELECT count(*) FROM Anagrafica WHERE ID=" & CLIENTE(ComboBox1.SelectedIndex) & ""
+        str_sql = "SELECT count(*) FROM Anagrafica WHERE ID=" & CLIENTE(ComboBox8.SelectedIndex) & ""
         oCmd5 = New OleDbCommand(str_sql, objConnection)
         RS_Anagrafica = oCmd5.ExecuteReader()
         RS_Anagrafica.Read()
         If (RS_Anagrafica(0) = 1) And CheckBox4.Checked = True Then
-            str_sql = "SELECT * FROM Anagrafica WHERE ID=" & CLIENTE(ComboBox1.SelectedIndex) & ""
+            str_sql = "SELECT * FROM Anagrafica WHERE ID=" & CLIENTE(ComboBox8.SelectedIndex) & ""
             oCmd5 = New OleDbCommand(str_sql, objConnection)
             Righe = oCmd5.ExecuteReader()
             Righe.Read()

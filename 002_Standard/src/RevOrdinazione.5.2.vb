@@ -126,12 +126,12 @@ Partial Public Class RevOrdinazione
         Dim MyCmD13 As New OleDbCommand(cmdText2, objConnection)
         If rowsy5 = 1 Then myDataAdapterA = MyCmD13.ExecuteScalar()
 
-        Dim SqlE1 As String = "SELECT count(*) FROM Fornitori WHERE ID=" & CLIENTE(ComboBox1.SelectedIndex) & ""
+        Dim SqlE1 As String = "SELECT count(*) FROM Fornitori WHERE ID=" & CLIENTE(ComboBox8.SelectedIndex) & ""
         Dim myCmdD1 As New OleDbCommand(SqlE1, objConnection)
         Dim myDrD1 As OleDbDataReader = myCmdD1.ExecuteReader()
         myDrD1.Read()
         If myDrD1(0) = 1 And CheckBox5.Checked = True Then
-            Filtro3 = "SELECT * FROM Fornitori WHERE ID=" & CLIENTE(ComboBox1.SelectedIndex) & ""
+            Filtro3 = "SELECT * FROM Fornitori WHERE ID=" & CLIENTE(ComboBox8.SelectedIndex) & ""
             Dim myCmdt3 As New OleDbCommand(Filtro3, objConnection)
             Dim MyDrTT3 As OleDbDataReader = myCmdt3.ExecuteReader()
             MyDrTT3.Read()

@@ -143,7 +143,7 @@ Partial Public Class zModDDT
         sSqlUpDateIntestazioneDDT.Parameters.AddWithValue("@Logo", Logo)
         Dim myScalar3 As MySqlDataAdapter = sSqlUpDateIntestazioneDDT.ExecuteScalar()
         'Prende le informazioni del Destinatario
-        MySql = "SELECT count(*) FROM Fornitori WHERE ID=" & CLIENTE(ComboBox1.SelectedIndex) & ""
+        MySql = "SELECT count(*) FROM Fornitori WHERE ID=" & CLIENTE(ComboBox8.SelectedIndex) & ""
         Dim myCommandSqlCliente = New MySqlCommand(MySql, objConnection)
         myData1 = myCommandSqlCliente.ExecuteReader()
         myData1.Read()
@@ -154,7 +154,7 @@ Partial Public Class zModDDT
         If presenzaCliente = 1 And CheckBox2.Checked = True Then
 
             'Seleziona un Cliente Salvato in archivio e lo valorizza
-            MySql = "SELECT * FROM Fornitori WHERE ID=" & CLIENTE(ComboBox1.SelectedIndex) & ""
+            MySql = "SELECT * FROM Fornitori WHERE ID=" & CLIENTE(ComboBox8.SelectedIndex) & ""
 
             Dim myCommandSelectCliente As MySqlCommand = New MySqlCommand(MySql, objConnection)
             myData2 = myCommandSelectCliente.ExecuteReader()

@@ -185,7 +185,7 @@ Partial Public Class zModFattura
         ''''''''''''''''''''''''''''''''''''''''''''''''''''''
         ' INSERISCO DATI DESTINATARIO
         ''''''''''''''''''''''''''''''''''''''''''''''''''''''
-        sSQL = "SELECT count(*) FROM Anagrafica WHERE ID=" & CLIENTE(ComboBox1.SelectedIndex) & ""
+        sSQL = "SELECT count(*) FROM Anagrafica WHERE ID=" & CLIENTE(ComboBox8.SelectedIndex) & ""
         cmd8 = New MySqlCommand(sSQL, objConnection)
         dbRead2 = cmd8.ExecuteReader()
         dbRead2.Read()
@@ -195,7 +195,7 @@ Partial Public Class zModFattura
         ' CheckBox2 is checked. In every other case the typed fields are saved.
         If CLI = 1 And CheckBox2.Checked = True Then
             ' se è un cliente
-            sSQL = "SELECT * FROM Anagrafica WHERE ID=" & CLIENTE(ComboBox1.SelectedIndex) & ""
+            sSQL = "SELECT * FROM Anagrafica WHERE ID=" & CLIENTE(ComboBox8.SelectedIndex) & ""
             cmd9 = New MySqlCommand(sSQL, objConnection)
             dbRead3 = cmd9.ExecuteReader()
             dbRead3.Read()

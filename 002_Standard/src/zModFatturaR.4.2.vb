@@ -211,7 +211,7 @@ Sh:
         Dim myaldfaaz As MySqlDataAdapter
         myaldfaaz = cercaposta3.ExecuteScalar()
         ' The count confirms that the supplier exists before its row is read.
-        dataagg = "SELECT count(*) FROM Fornitori WHERE ID=" & Me.CLIENTE(ComboBox1.SelectedIndex) & ""
+        dataagg = "SELECT count(*) FROM Fornitori WHERE ID=" & Me.CLIENTE(ComboBox8.SelectedIndex) & ""
         Dim cercamateriaal3 As New MySqlCommand(dataagg, objConnection)
         Dim tirrtt2 As MySqlDataReader
         tirrtt2 = cercamateriaal3.ExecuteReader()
@@ -222,7 +222,7 @@ Sh:
         ' ticked. In every other case the recipient fields typed on the form are written, after a
         ' warning.
         If dicdic1 = 1 And CheckBox2.Checked = True Then
-            dataagg = "SELECT * FROM Fornitori WHERE ID=" & Me.CLIENTE(ComboBox1.SelectedIndex) & ""
+            dataagg = "SELECT * FROM Fornitori WHERE ID=" & Me.CLIENTE(ComboBox8.SelectedIndex) & ""
             Dim idpozz As New MySqlCommand(dataagg, objConnection)
             Dim mtricke As MySqlDataReader
             mtricke = idpozz.ExecuteReader()

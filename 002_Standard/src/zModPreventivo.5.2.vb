@@ -237,7 +237,7 @@ flag:
         mySqlQueryID = "SELECT count(*) FROM Anagrafica WHERE ID=@ID"
 
         sqlCommand14 = New MySqlCommand(mySqlQueryID, objConnection)
-        sqlCommand14.Parameters.AddWithValue("@ID", CLIENTE(ComboBox1.SelectedIndex))
+        sqlCommand14.Parameters.AddWithValue("@ID", CLIENTE(ComboBox8.SelectedIndex))
         datareaderchecker = sqlCommand14.ExecuteReader
         datareaderchecker.Read()
         NomeCliente = datareaderchecker.Item(0)
@@ -253,7 +253,7 @@ flag:
 
             Dim sqlCommandID As MySqlCommand
             sqlCommandID = New MySqlCommand(mySqlQueryID, objConnection)
-            sqlCommandID.Parameters.AddWithValue("@ID", CLIENTE(ComboBox1.SelectedIndex))
+            sqlCommandID.Parameters.AddWithValue("@ID", CLIENTE(ComboBox8.SelectedIndex))
             Dim datareaderID As MySqlDataReader
 
             datareaderID = sqlCommandID.ExecuteReader

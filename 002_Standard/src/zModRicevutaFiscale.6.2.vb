@@ -149,7 +149,7 @@ Partial Public Class zModRicevutaFiscale
 
         '' CLIENTE
 
-        MySelect1 = "SELECT count(*) FROM Anagrafica WHERE ID=" & CLIENTE(ComboBox1.SelectedIndex) & ""
+        MySelect1 = "SELECT count(*) FROM Anagrafica WHERE ID=" & CLIENTE(ComboBox8.SelectedIndex) & ""
         objCommand0c = New MySqlCommand(MySelect1, objConnection)
         objReader70 = objCommand0c.ExecuteReader
         objReader70.Read()
@@ -158,7 +158,7 @@ Partial Public Class zModRicevutaFiscale
         ' Stored customer data is used only when the record exists once and CheckBox2 is ticked.
         ' Otherwise the typed recipient fields are saved and the user is warned.
         If NumRecord = 1 And CheckBox2.Checked = True Then
-            MySelect1 = "SELECT * FROM Anagrafica WHERE ID=" & CLIENTE(ComboBox1.SelectedIndex) & ""
+            MySelect1 = "SELECT * FROM Anagrafica WHERE ID=" & CLIENTE(ComboBox8.SelectedIndex) & ""
             objCommand = New MySqlCommand(MySelect1, objConnection)
             objReader2 = objCommand.ExecuteReader
             objReader2.Read()

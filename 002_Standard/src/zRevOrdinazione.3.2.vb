@@ -190,9 +190,9 @@ Partial Public Class zRevOrdinazione
 
         If Dat = 1 Then resul0 = com0.ExecuteScalar
 
-        ' The supplier ID comes from CLIENTE at ComboBox1's selected index. With no selection the
+        ' The supplier ID comes from CLIENTE at ComboBox8's selected index. With no selection the
         ' index is -1, which is outside the array.
-        stm0 = "SELECT count(*) FROM Fornitori WHERE ID=" + CLIENTE(ComboBox1.SelectedIndex).ToString + ""
+        stm0 = "SELECT count(*) FROM Fornitori WHERE ID=" + CLIENTE(ComboBox8.SelectedIndex).ToString + ""
         Dim cmd As MySqlCommand
         cmd = New MySqlClient.MySqlCommand(stm0, objConnection)
         Dim DTR4 As MySqlDataReader
@@ -209,7 +209,7 @@ Partial Public Class zRevOrdinazione
         If num = 1 And CheckBox5.Checked Then
 
             Dim stm9 As String
-            stm9 = "SELECT * FROM Fornitori WHERE ID=" + CLIENTE(ComboBox1.SelectedIndex).ToString + ""
+            stm9 = "SELECT * FROM Fornitori WHERE ID=" + CLIENTE(ComboBox8.SelectedIndex).ToString + ""
             Dim cmd9 As MySqlCommand
 
             cmd9 = New MySqlClient.MySqlCommand(stm9, objConnection)
