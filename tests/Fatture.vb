@@ -408,6 +408,23 @@ Public Class Fatture
         Assert.AreEqual("Montatura|pz|2|50|0.22" & vbLf & "Astuccio|pz|1|10|0.22", Leggi(remoto, "SELECT Descrizione,Un,Quantità,PrezzoUni,AliquotaIVA FROM ContenutoFatturaR WHERE Fattura=" & fattura & " ORDER BY ID"))
     End Sub
 
+    ' Registra Fattura Ricevuta: a row of 1 x 12,50 at 22 % with a discount of 0 is completed with its
+    ' total 15,25, no error shown.
+    <Test>
+    Public Sub zInsFatturaRCompletaUnaRigaConPrezzoDecimaleESconto0()
+        Dim messaggi As New List(Of String)
+        Dim principale As Standard.Principale = Accedi(messaggi)
+        Try
+            Dim form As Form = ApriLavoro(principale, True, messaggi, DatiSocietari & DueFornitori & Tabelle, "ToolStripMenuItem12", "InsFatturaR")
+            Riga(form, "1", "Astuccio", "12,50", "22", "0")
+            Assert.AreEqual("15,25", Casella(form, "DataGridView1").Rows(0).Cells(8).Value & "")
+            Assert.AreEqual(0, messaggi.Count, String.Join(" / ", messaggi))
+        Finally
+            Esci(principale)
+        End Try
+        NessunErrore()
+    End Sub
+
     ' Modifica Fattura Ricevuta: received invoice 1 of March 2025 picked, a row added, the payment changed,
     ' the other supplier picked and taken Da Anagrafica, the preview looked at, then MODIFICA.
     <Test>

@@ -94,7 +94,7 @@ Partial Public Class zInsFatturaR
                 Dim Prez = Math.Round(Price, 3, MidpointRounding.AwayFromZero)
                 ' Without a discount, cell 8 is round(price + cell 9 * rate/100 - cell 7, 2) *
                 ' qty, rounded again. Price 10, rate 22, qty 3: 12,20 * 3 = 36,60.
-                Price = (Prez.ToString & Decimali)
+                Price = Prez
 
                 'ATTUALE aggiornato da Articolidescrizione:  ok doppio sconto, prezzo senza decimali
                 DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(8).Value = Math.Round(Math.Round((Price + (DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(9).Value * (DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(6).Value / 100)) - DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(7).Value), 2, MidpointRounding.AwayFromZero) * DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(1).Value, 2, MidpointRounding.AwayFromZero)
