@@ -30,6 +30,38 @@ Public Class BusteTessereEStorico
         Assert.AreEqual("1", LeggiSu(remoto, "SELECT count(*) FROM Table08,Scadenzario WHERE CODICE='buste' AND Buste=Table08.ID AND Campo2='Acconto'"))
     End Sub
 
+    ' The envelope of PrezzoVuoto, then in Situazione Buste chosen, its deposit box emptied and modified:
+    ' the deposit counts as none, so its reminder stays open with the new deposit, and the change is logged.
+    <Test>
+    Public Sub StampabustaAccontoVuotoAggiornaIlPromemoria()
+        AccontoVuoto(False)
+    End Sub
+
+    <Test>
+    Public Sub zStampabustaAccontoVuotoAggiornaIlPromemoria()
+        AccontoVuoto(True)
+    End Sub
+
+    Private Sub AccontoVuoto(ByVal remoto As Boolean)
+        Dim messaggi As New List(Of String)
+        Dim principale As Form = AccediSu(messaggi, remoto)
+        Try
+            EseguiSu(remoto, "INSERT INTO Anagrafica (RagioneSociale,Cognome,Nome,DataNascita) VALUES ('','Rossi','Maria','1970-05-01')")
+            Busta(principale, remoto)
+            Premi(principale, "SituazioneBusteToolStripMenuItem")
+            Dim buste As Form = Modulo(If(remoto, "z", "") & "Stampabusta")
+            Attendi(Function() buste.Visible)
+            Clienti.Clicca(buste, Casella(buste, "DataGridView1"), 0)
+            Casella(buste, "TextBox11").Text = ""
+            Clic(buste, "Button3")
+            Assert.AreEqual({"Busta Salvata.", "Busta Modificata."}, messaggi.Where(Function(m) m.StartsWith("Busta")).ToArray(), String.Join(" / ", messaggi))
+        Finally
+            Esci(principale)
+        End Try
+        Assert.AreEqual("N|Busta in lavorazione (Acconto:€)", LeggiSu(remoto, "SELECT Fatto,Nota1 FROM Scadenzario"))
+        Assert.AreEqual("1", LeggiSu(remoto, "SELECT count(*) FROM Operazioni WHERE Testo LIKE 'Modificata Busta%'"))
+    End Sub
+
     ' An envelope saved for a client who is then deleted, and one for a second client: Situazione Buste
     ' lists "Sconosciuto" for the first and still the second client's name (MariaDB only: there a
     ' reader left open blocks the connection).

@@ -769,7 +769,7 @@ Public Class Clienti
     End Function
 
     ' A row of the form's DataGridView1 clicked with the left button (its MouseClick handler).
-    Private Shared Sub Clicca(ByVal form As Form, ByVal griglia As DataGridView, ByVal riga As Integer)
+    Friend Shared Sub Clicca(ByVal form As Form, ByVal griglia As DataGridView, ByVal riga As Integer)
         griglia.CurrentCell = griglia.Item(1, riga)
         form.GetType().GetMethod("DataGridView1_MouseClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(form, New Object() {griglia, New MouseEventArgs(MouseButtons.Left, 1, 10, 10, 0)})
     End Sub

@@ -554,7 +554,7 @@ Partial Public Class Stampabusta
         Dim Conta As New OleDbCommand("SELECT count(*) FROM Scadenzario WHERE Buste=?", objConnection)
         Conta.Parameters.AddWithValue("?", ID)
         Dim esiste As Integer = Conta.ExecuteScalar()
-        If totale > TextBox11.Text * 1 Then
+        If totale > Importo(TextBox11.Text) Then
             ' The reminder's date is the last of the ticked processing dates.
             Dim scadenza As Date
             If CheckBox7.Checked Then scadenza = DateTimePicker1.Value.Date

@@ -108,10 +108,10 @@ Partial Public Class zStampabusta
 
         If nEsisteBusta > 0 Then
             ' A balance is due when the total exceeds the deposit in TextBox11. Example: total 200
-            ' against deposit 80 keeps the reminder open, while deposit 200 marks it done. The
-            ' deposit is converted outside the Try, so a non-numeric deposit raises here after
-            ' Table08 has already been saved. A total forced to 0 also falls into the done branch.
-            If dPreventivo > (CDbl(TextBox11.Text) * 1) Then
+            ' against deposit 80 keeps the reminder open, while deposit 200 marks it done. An
+            ' empty or non-numeric deposit counts as 0, as on a new envelope. A total forced to 0
+            ' also falls into the done branch.
+            If dPreventivo > Importo(TextBox11.Text) Then
 
                 Dim sContatto As String
 
@@ -166,7 +166,7 @@ Partial Public Class zStampabusta
 
 
         Else
-            If dPreventivo > (CDbl(TextBox11.Text) * 1) Then
+            If dPreventivo > Importo(TextBox11.Text) Then
                 Dim sContatto As String
                 sqlInsert = "SELECT Nome FROM Utente2 WHERE 1"
                 sContatto = LeggiValore(ConnessioneAccess(), sqlInsert)
