@@ -74,6 +74,32 @@ Public Class NuovaOrdinazioneRigheEStampa
         Assert.AreEqual("Occhi Spa|R", LeggiSu(remota, "SELECT RagSociale,Intestazione FROM ClienteOrdinazione"))
     End Sub
 
+    <Test>
+    Public Sub OrdinazioneNonSalvataNonLasciaRighe()
+        NonSalvata(False, 3)
+    End Sub
+
+    <Test>
+    Public Sub zOrdinazioneNonSalvataNonLasciaRighe()
+        NonSalvata(True, 1)
+    End Sub
+
+    ' An order to Occhi Spa typed by hand, its one row's cella then emptied (the quantity on
+    ' MariaDB, the description on Access: the save stops on it), emitted with IMMEDIATA: it is not
+    ' said to be emitted, and neither the order nor its supplier's row stays in the database.
+    Private Shared Sub NonSalvata(ByVal remota As Boolean, ByVal cella As Integer)
+        Documenti.Prova(remota, Sub(principale, messaggi)
+                                    Dim ordine As Form = Nuova(principale, remota)
+                                    Casella(ordine, "TextBox20").Text = "Occhi Spa"
+                                    Riga(ordine, "1", "Lenti", "10,00", "22")
+                                    CType(Casella(ordine, "DataGridView1"), DataGridView).Rows(0).Cells(cella).Value = Nothing
+                                    Clic(ordine, "Button2")
+                                    Assert.IsFalse(messaggi.Contains("Ordinazione emessa"), String.Join(" / ", messaggi))
+                                    File.Delete(Path.Combine(Application.StartupPath, "Error.log"))
+                                End Sub, DialogResult.No)
+        Assert.AreEqual("0|0", LeggiSu(remota, "SELECT (SELECT count(*) FROM Ordinazioni),(SELECT count(*) FROM ClienteOrdinazione)"))
+    End Sub
+
     ' Nuova ordinazione opened from its menu item, with the first payment picked.
     Private Shared Function Nuova(ByVal principale As Form, ByVal remota As Boolean) As Form
         Premi(principale, "NuovaOrdinazioneToolStripMenuItem")

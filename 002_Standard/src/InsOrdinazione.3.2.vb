@@ -21,7 +21,7 @@ Partial Public Class InsOrdinazione
         ' empty result. If several rows share the code, the first ID read is returned.
         strQuery = "SELECT count(*) FROM Merce Where CODINT=?"
 
-        Dim objCommand As OleDbCommand = New OleDbCommand(strQuery, objConnection)
+        Dim objCommand As OleDbCommand = New OleDbCommand(strQuery, objConnection, trans)
         ' OLE DB binds "?" by position, so the parameter name is not used. A Nothing code is sent
         ' as "".
         objCommand.Parameters.AddWithValue("@CODINT", If(CodInt, ""))
@@ -36,7 +36,7 @@ Partial Public Class InsOrdinazione
         If NumORDINI > 0 Then
             strQuery = "SELECT ID FROM Merce Where CODINT=?"
 
-            Dim objCommand2 As OleDbCommand = New OleDbCommand(strQuery, objConnection)
+            Dim objCommand2 As OleDbCommand = New OleDbCommand(strQuery, objConnection, trans)
             objCommand2.Parameters.AddWithValue("@CODINT", If(CodInt, ""))
             Dim objReader2 As OleDbDataReader
             objReader2 = objCommand2.ExecuteReader
@@ -123,7 +123,7 @@ Partial Public Class InsOrdinazione
         ' and TextBox21 are needed.
         If DataGridView1.RowCount > 0 And (TextBox20.Text <> "" Or TextBox19.Text <> "" And TextBox21.Text <> "") And ComboBox4.Text <> "" Then
 
-            emettifattura()
+            If Not emettifattura() Then Exit Sub
             MsgBox("Ordinazione emessa")
             ' richiedistampa counts the DataGridView1 rows for paging, so it runs before
             ' cancellatutto.

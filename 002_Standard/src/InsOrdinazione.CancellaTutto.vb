@@ -122,7 +122,7 @@ gestisci:
     ''' and invoice number are refreshed for the next order.
     ''' </summary>
     Private Sub Button6_Click(sender As System.Object, e As System.EventArgs) Handles Button6.Click
-        Call emettifattura()
+        If Not emettifattura() Then Exit Sub
         MsgBox("Ordinazione salvata")
         Call richiedistampa()
         Call cancellatutto()

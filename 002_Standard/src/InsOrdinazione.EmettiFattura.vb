@@ -5,7 +5,13 @@ Imports Standard.Funzioni
 Partial Public Class InsOrdinazione
     Inherits Form
 
-    Private Sub emettifattura()
+    ' The transaction of the order being saved, begun by emettifattura: the commands it runs, and
+    ' those of controllaMerceOrdinata and RicavaIDMerce that it calls, run in it, and closing the
+    ' connection in its errorHandler rolls back what they wrote.
+    Dim trans As OleDbTransaction
+
+    Private Function emettifattura() As Boolean
+        ' True once all is saved; False after an error, which has been shown and logged.
         On Error GoTo errorHandler
         Dim comando As OleDbCommand
         Dim adattatore As OleDbDataAdapter
@@ -26,6 +32,7 @@ Partial Public Class InsOrdinazione
         If objConnection.State = ConnectionState.Closed Then
             objConnection.Open()
         End If
+        trans = objConnection.BeginTransaction()
         idcliente = TextBox1.Text
         dataordinazione = TextBox2.Text
         giorno = dataordinazione.Day
@@ -37,19 +44,19 @@ Partial Public Class InsOrdinazione
         End If
         ComboBox4.Text = ComboBox4.Text.Replace("'", "''")
         query = "INSERT INTO Ordinazioni (Numero,Giorno,Mese,Anno,Pagamento,ST,SIN,SIM,ARTIVA,Validita,Confermato,Consegnata,GiorniConsegna) VALUES (" & TextBox1.Text & "," & giorno & "," & mese & "," & anno & ",'" & ComboBox4.Text & "','" & TextBox15.Text.Replace("'", "''") & "','" & TextBox16.Text.Replace("'", "''") & "','" & TextBox17.Text.Replace("'", "''") & "','" & ComboBox6.Text.Replace("'", "''") & "','" & TextBox23.Text.Replace("'", "''") & "','" & daemettere & "',0," & NumericUpDown1.Value & ")"
-        comando = New OleDbCommand(query, objConnection)
+        comando = New OleDbCommand(query, objConnection, trans)
         adattatore = comando.ExecuteScalar
         ComboBox4.Text = ComboBox4.Text.Replace("''", "'")
         Dim comando77 As OleDbCommand
         Dim lettore77 As OleDbDataReader
         query = "SELECT ID FROM Ordinazioni WHERE Numero=" & TextBox1.Text & " AND Anno=" & anno & ""
-        comando77 = New OleDbCommand(query, objConnection)
+        comando77 = New OleDbCommand(query, objConnection, trans)
         lettore77 = comando77.ExecuteReader
         lettore77.Read()
         idcliente = lettore77(0)
         lettore77.Close()
         query = "SELECT count(*) FROM DatiOrdinazione"
-        commandprodotti = New OleDbCommand(query, objConnection)
+        commandprodotti = New OleDbCommand(query, objConnection, trans)
         reader = commandprodotti.ExecuteReader
         reader.Read()
         count = reader(0)
@@ -69,7 +76,7 @@ Partial Public Class InsOrdinazione
             Dim comando14 As OleDbCommand
             Dim lettore14 As OleDbDataReader
             query = "SELECT * FROM DatiOrdinazione"
-            comando14 = New OleDbCommand(query, objConnection)
+            comando14 = New OleDbCommand(query, objConnection, trans)
             lettore14 = comando14.ExecuteReader
             lettore14.Read()
             nome0 = lettore14(1).ToString
@@ -95,11 +102,11 @@ Partial Public Class InsOrdinazione
             lettore14.Close()
         End If
         query = "INSERT INTO IntestazioneOrdinazione (Fattura,Nome,Via,N,CAP,Citta,Stato,Piva,CF,Reg,Logo) VALUES (" & idcliente & ",'" & nome0 & "','" & indirizzo1 & "','" & n2 & "','" & cap2 & "','" & citta2 & "','" & stato2 & "','" & piva2 & "','" & cf2 & "','" & reg2 & "','" & logo2 & "')"
-        comando3 = New OleDbCommand(query, objConnection)
+        comando3 = New OleDbCommand(query, objConnection, trans)
         adapter3 = comando3.ExecuteScalar
         query = "INSERT INTO IvaOrdinazioni (IDFattura,IVA1,IVA2,IVA3,IVA4) VALUES (?,?,?,?,?)"
         Dim command1000 As OleDbCommand
-        command1000 = New OleDbCommand(query, objConnection)
+        command1000 = New OleDbCommand(query, objConnection, trans)
         command1000.Parameters.AddWithValue("@IDFattura", idcliente)
         command1000.Parameters.AddWithValue("@IVA1", Principale.IVA1.Text)
         command1000.Parameters.AddWithValue("@IVA2", Principale.IVA2.Text)
@@ -110,7 +117,7 @@ Partial Public Class InsOrdinazione
         If Immediata = 0 And ComboBox1.SelectedIndex <> -1 Then cercatipocliente = CLIENTE(ComboBox1.SelectedIndex) Else cercatipocliente = 0
         query = "SELECT count(*) FROM Fornitori WHERE ID=" & cercatipocliente & ""
         Dim command10 As OleDbCommand
-        command10 = New OleDbCommand(query, objConnection)
+        command10 = New OleDbCommand(query, objConnection, trans)
         Dim reader10 As OleDbDataReader = command10.ExecuteReader
         reader10.Read()
         Dim ragsociale5, nome5, cognome5 As String
@@ -120,7 +127,7 @@ Partial Public Class InsOrdinazione
             Dim command11 As OleDbCommand
             Dim reader11 As OleDbDataReader
             Dim passaggiodenaro5 As Object
-            command11 = New OleDbCommand(query, objConnection)
+            command11 = New OleDbCommand(query, objConnection, trans)
             reader11 = command11.ExecuteReader
             reader11.Read()
             ragsociale5 = reader11(1).ToString
@@ -156,7 +163,7 @@ Partial Public Class InsOrdinazione
             query = "INSERT INTO ClienteOrdinazione (Fattura,RagSociale,Cognome,Nome,Via,N,CAP,Città,Piva,CF,Stato,Provincia,Intestazione) VALUES (" & idcliente & ",'" & ragsociale5 & "','" & cognome5 & "','" & nome5 & "','" & via5 & "','" & civico5 & "','" & cap5 & "','" & citta5 & "','" & piva5 & "','" & cf5 & "','" & Paese5 & "','" & passaggiodenaro5 & "','" & intestazione9 & "')"
             Dim command72 As OleDbCommand
             Dim adapter72 As OleDbDataAdapter
-            command72 = New OleDbCommand(query, objConnection)
+            command72 = New OleDbCommand(query, objConnection, trans)
             adapter72 = command72.ExecuteScalar
         Else
             If cercatipocliente <> 0 Then MsgBox("I Dati del Fornitore sono stati rimossi dal DataBase!" & Chr(13) & "L'Ordinazione sarà emessa con i dati visualizzati.", MsgBoxStyle.Exclamation)
@@ -178,7 +185,7 @@ Partial Public Class InsOrdinazione
             query = "INSERT INTO ClienteOrdinazione (Fattura,RagSociale,Cognome,Nome,Via,N,CAP,Città,Piva,CF,Stato,Provincia,Intestazione) VALUES (" & idcliente & ",'" & TextBox20.Text & "','" & TextBox19.Text & "','" & TextBox21.Text & "','" & TextBox4.Text & "','" & TextBox5.Text & "','" & TextBox7.Text & "','" & TextBox3.Text & "','" & TextBox8.Text & "','" & TextBox9.Text & "','" & TextBox18.Text & "','" & TextBox22.Text & "','" & ocn & "')"
             Dim command56 As OleDbCommand
             Dim adapter56 As OleDbDataAdapter
-            command56 = New OleDbCommand(query, objConnection)
+            command56 = New OleDbCommand(query, objConnection, trans)
             adapter56 = command56.ExecuteScalar()
             TextBox8.Text = TextBox8.Text.Replace("''", "'")
             TextBox3.Text = TextBox3.Text.Replace("''", "'")
@@ -211,7 +218,7 @@ Partial Public Class InsOrdinazione
             um3 = um3.Replace("'", "''")
             query = "INSERT INTO ContenutoOrdinazione (Fattura,Descrizione,Un,Quantità,PrezzoUni,AliquotaIVA,Sconto,CODICE,Prez3,IDMerce,Caricata) VALUES (" & idcliente & ",'" & t9 & "','" & um3 & "','" & Replace(prezzounitario, "'", "''") & "','" & Replace(s9, "'", "''") & "','" & PrezzoUnitarioScontato & "','" & Replace(outletdescrizione, "'", "''") & "','" & Replace(Prezzo3, "'", "''") & "','" & Replace(sconto3, "'", "''") & "'," & RicavaIDMerce(DataGridView1(2, rg).Value) & ",0)"
             Dim command77777 As OleDbCommand
-            command77777 = New OleDbCommand(query, objConnection)
+            command77777 = New OleDbCommand(query, objConnection, trans)
             Dim adapter77777 As OleDbDataAdapter
             adapter77777 = command77777.ExecuteScalar
             If CheckBox4.Checked = True Then
@@ -225,7 +232,7 @@ Partial Public Class InsOrdinazione
         query = "INSERT INTO Table01 (CampoA3,CampoA4) VALUES ('" & idcliente & "','" & NuovoGruppo & "')"
         Dim comando2 As OleDbCommand
         Dim adattatore2 As OleDbDataAdapter
-        comando2 = New OleDbCommand(query, objConnection)
+        comando2 = New OleDbCommand(query, objConnection, trans)
         adattatore2 = comando2.ExecuteScalar
         If ComboBox6.Visible = True Then
             Dim EtichettaCapo, etichettacapoinserimento As String
@@ -246,8 +253,9 @@ Partial Public Class InsOrdinazione
         query = "INSERT INTO Operazioni (Data,Ora,Testo,Utente) VALUES ('" & Now.Date & "','" & Now.Hour & ":" & Now.Minute & "','Emessa Ordinazione N°" & TextBox1.Text & " del " & TextBox2.Text & "','" & Utente455 & "');"
         Dim comando55 As OleDbCommand
         Dim adattatore55 As OleDbDataAdapter
-        comando55 = New OleDbCommand(query, objConnection)
+        comando55 = New OleDbCommand(query, objConnection, trans)
         adattatore55 = comando55.ExecuteScalar()
+        trans.Commit()
         If objConnection.State = ConnectionState.Open Then
             objConnection.Close()
         End If
@@ -256,6 +264,7 @@ Partial Public Class InsOrdinazione
             objConnection.Close()
         End If
         Immediata = 0
+        emettifattura = True
 errorHandler:
         If Err.Number <> 0 Then
             If reader10 IsNot Nothing AndAlso Not reader10.IsClosed Then reader10.Close()
@@ -263,7 +272,7 @@ errorHandler:
             MsgBox("Unexpected error" & Err.Number.ToString & " in Form " & Me.Name.ToString & Chr(13) & Chr(10) & "Contattare il Fornitore del Software per segnalare l'errore.")
             File.AppendAllText(Application.StartupPath & "\Error.log", DateTime.Now.Day.ToString & "/" & DateTime.Now.Month.ToString & "/" & DateTime.Now.Year.ToString & " Ora:" & DateTime.Now.Hour & ":" & DateTime.Now.Minute & " - Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString & " - Descrizione Tecnica: " & Err.Description & Chr(13) + Chr(10))
         End If
-    End Sub
+    End Function
 
     Private Sub controllaMerceOrdinata(ByVal IDOrd As Integer, ByVal ii As Integer)
 
@@ -280,7 +289,7 @@ errorHandler:
         Dim command3456 As OleDbCommand
         Dim reader3456 As OleDbDataReader
         query = "SELECT max(ID) FROM ContenutoOrdinazione WHERE fattura=" & IDOrd
-        command3456 = New OleDbCommand(query, objConnection)
+        command3456 = New OleDbCommand(query, objConnection, trans)
         reader3456 = command3456.ExecuteReader
         reader3456.Read()
         IDUltimaMerceOrdinata = reader3456(0)
@@ -298,7 +307,7 @@ errorHandler:
         DataPrevista = giornista2 & "/" & mesista2 & "/" & annista2
         If DataGridView1(2, ii).Value.ToString.TrimEnd(" "c) = "" Then
             query = "INSERT INTO MerceOrdinata (IDOrdinazione,DataOrdinazione,DataConsegna,DataPrevista,IDMerce,Qta,Consegnata,Descrizione,IDCOrdinazione) VALUES (?,?,?,?,0,?,'NO',?,?)"
-            command56 = New OleDbCommand(query, objConnection)
+            command56 = New OleDbCommand(query, objConnection, trans)
             command56.Parameters.AddWithValue("@IDOrdinazione", IDOrd)
             command56.Parameters.AddWithValue("@DataOrdinazione", DataordinazioneDA)
             command56.Parameters.AddWithValue("@DataConsegna", DataordinazioneA3)
@@ -309,7 +318,7 @@ errorHandler:
             adapter443 = command56.ExecuteScalar()
         Else
             query = "INSERT INTO MerceOrdinata (IDOrdinazione,DataOrdinazione,DataConsegna,DataPrevista,IDMerce,Qta,Consegnata,Descrizione,IDCOrdinazione) VALUES (?,?,?,?,?,?,'NO',?,?)"
-            command56 = New OleDbCommand(query, objConnection)
+            command56 = New OleDbCommand(query, objConnection, trans)
             command56.Parameters.AddWithValue("@IDOrdinazione", IDOrd)
             command56.Parameters.AddWithValue("@DataOrdinazione", DataordinazioneDA)
             command56.Parameters.AddWithValue("@DataConsegna", DataordinazioneA3)
@@ -330,7 +339,7 @@ errorHandler:
         Dim reader As OleDbDataReader
         Dim esiste As Integer
         Dim strQuery As String = "SELECT count(*) FROM Merce Where CODINT=?"
-        command = New OleDbCommand(strQuery, objConnection)
+        command = New OleDbCommand(strQuery, objConnection, trans)
         command.Parameters.AddWithValue("@CodInt", If(CodInt, ""))
         reader = command.ExecuteReader
         reader.Read()
@@ -341,7 +350,7 @@ errorHandler:
             Dim command33 As OleDbCommand
             Dim reader33 As OleDbDataReader
             Dim IDMerce As Integer
-            command33 = New OleDbCommand(strQuery, objConnection)
+            command33 = New OleDbCommand(strQuery, objConnection, trans)
             command33.Parameters.AddWithValue("@CodInt", If(CodInt, ""))
             reader33 = command33.ExecuteReader
             reader33.Read()

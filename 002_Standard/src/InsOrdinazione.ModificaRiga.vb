@@ -38,7 +38,7 @@ Partial Public Class InsOrdinazione
         ' And binds tighter than Or, so this needs rows, a ComboBox4 value, and either TextBox20
         ' or both TextBox19 and TextBox21. VB And/Or evaluate every operand.
         If Not DataGridView1.RowCount <= 0 And (TextBox20.Text <> "" Or TextBox19.Text <> "" And TextBox21.Text <> "") And ComboBox4.Text <> "" Then
-            emettifattura()
+            If Not emettifattura() Then Exit Sub
             MsgBox("Ordinazione emessa")
             ' Printing must come before cancellatutto because richiedistampa reads the row count
             ' of DataGridView1.

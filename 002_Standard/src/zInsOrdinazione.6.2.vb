@@ -96,7 +96,7 @@ Err_Handler:
         ' The invoice is issued before the confirmation and printing is offered before
         ' cancellatutto resets the form. The customer list is then refilled and numerofattura runs
         ' last.
-        emettifattura()
+        If Not emettifattura() Then Exit Sub
         MsgBox("Ordinazione salvata")
         richiedistampa()
         cancellatutto()

@@ -6,10 +6,11 @@ Partial Public Class zInsOrdinazione
 
     ''' <summary>
     ''' Writes the order header, letterhead, VAT rates, supplier, lines, note and operation log
-    ''' one command at a time on the shared connection. No transaction wraps them, so an error
-    ''' part-way leaves the rows already inserted in place.
+    ''' one command at a time on the shared connection, in one transaction committed after the
+    ''' last one: an error part-way closes the connection, which rolls back the rows already
+    ''' inserted. True once all is saved; False after an error, which has been shown and logged.
     ''' </summary>
-    Private Sub emettifattura()
+    Private Function emettifattura() As Boolean
         On Error GoTo ErrorHandler
         Dim Qta As String
         Dim Articolo As String
@@ -92,6 +93,7 @@ Partial Public Class zInsOrdinazione
         If objConnection.State = ConnectionState.Closed Then
             objConnection.Open()
         End If
+        Dim trans As MySqlTransaction = objConnection.BeginTransaction()
         ID_Fatture = TextBox1.Text
         ' The text is converted with the current culture. Text that is not a valid date goes
         ' to the error handler before anything is written.
@@ -340,6 +342,7 @@ Partial Public Class zInsOrdinazione
         objCommand3.Parameters.AddWithValue("@Testo", "Emessa Ordinazione N°" & TextBox1.Text & " del " & TextBox2.Text)
         objCommand3.Parameters.AddWithValue("@Utente", Utente)
         ObjAdapter5 = objCommand3.ExecuteScalar
+        trans.Commit()
         If objConnection.State = ConnectionState.Open Then
             objConnection.Close()
         End If
@@ -355,9 +358,10 @@ Partial Public Class zInsOrdinazione
             ' Erl reports the last numbered source line, so it logs 0 when no lines carry
             ' numbers.
             File.AppendAllText(Application.StartupPath & "\Error.log", Date.Now.Day.ToString & "/" & Date.Now.Month.ToString & "/" & Date.Now.Year.ToString & " Ora:" & Date.Now.Hour & ":" & DateTime.Now.Minute & " - " & "Error Number: " & Err.Number & " Line:" & Err.Erl & " in Form " & Me.Name.ToString() & " - Descrizione Tecnica: " & Err.Description & vbCrLf)
-            Exit Sub
+            Exit Function
         End If
-        Exit Sub
+        emettifattura = True
+        Exit Function
 ErrorHandler:
 
         If Err.Number <> 0 Then
@@ -369,8 +373,8 @@ ErrorHandler:
             If objConnection.State <> ConnectionState.Closed Then
                 objConnection.Close()
             End If
-            Exit Sub
+            Exit Function
         End If
-    End Sub
+    End Function
 
 End Class

@@ -140,7 +140,7 @@ Partial Public Class zInsOrdinazione
         ' And binds tighter than Or. The test reads: rows > 0 and (TextBox20 filled, or both
         ' TextBox19 and TextBox21 filled) and ComboBox4 filled.
         If DataGridView1.RowCount > 0 And ((Not TextBox20.Text = "") Or (Not TextBox19.Text = "") And (Not TextBox21.Text = "")) And Not ComboBox4.Text = "" Then
-            emettifattura()
+            If Not emettifattura() Then Exit Sub
             MsgBox("Ordinazione emessa")
             ' Printing must come before cancellatutto, because the page counts are taken from
             ' DataGridView1's rows.

@@ -120,7 +120,7 @@ Err_:
   ''' Printing runs before the rows are cleared, so the printout still has the order's rows.
   ''' </summary>
   Private Sub Button6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button6.Click
-    Call emettifattura()
+    If Not emettifattura() Then Exit Sub
     MsgBox("Ordinazione salvata")
     Call richiedistampa()
     Call cancellatutto()

@@ -15,9 +15,10 @@ Partial Public Class zInsOrdinazione
     Friend WithEvents TextBox16 As System.Windows.Forms.TextBox
     Friend WithEvents TextBox15 As System.Windows.Forms.TextBox
 
-    Private Sub emettifattura()
-        ' Each statement commits on its own. If a later step fails, the rows already inserted for
-        ' this order stay in the database.
+    Private Function emettifattura() As Boolean
+        ' The statements run in one transaction, committed after the last one. If a step fails,
+        ' closing the connection in errHandler rolls back the rows already inserted for this
+        ' order. True once all is saved; False after an error, which has been shown and logged.
         On Error GoTo errHandler
         Dim celimp As String
         Dim querySCA, querySCA3, querySCA2 As MySqlCommand
@@ -60,6 +61,7 @@ Partial Public Class zInsOrdinazione
         If objConnection.State = ConnectionState.Closed Then
             objConnection.Open()
         End If
+        Dim trans As MySqlTransaction = objConnection.BeginTransaction()
 
 
         UltRecordFatt = CInt(TextBox1.Text)
@@ -334,6 +336,7 @@ Partial Public Class zInsOrdinazione
         querySCA.Parameters.AddWithValue("@Testo", "Emessa Ordinazione N°" & TextBox1.Text & " del " & TextBox2.Text)
         querySCA.Parameters.AddWithValue("@Utente", utente)
         readerSCA2 = querySCA.ExecuteScalar()
+        trans.Commit()
         If objConnection.State = ConnectionState.Open Then objConnection.Close()
 
         If objConnection.State = ConnectionState.Open Then objConnection.Close()
@@ -342,6 +345,7 @@ Partial Public Class zInsOrdinazione
         ' This is reset only when every step succeeded. After an error the form keeps its current
         ' mode.
         Immediata = 0
+        emettifattura = True
 
 
 errHandler:
@@ -353,7 +357,7 @@ errHandler:
         Else
 
         End If
-    End Sub
+    End Function
     ''' <summary>
     ''' Records the delivery expected for grid row ii of order IDOrd. It has no handler of its own,
     ''' so its errors reach the handler in emettifattura.

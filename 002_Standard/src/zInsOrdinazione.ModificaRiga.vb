@@ -119,7 +119,7 @@ Partial Public Class zInsOrdinazione
         ' TextBox21) and a value in ComboBox4.
         If DataGridView1.RowCount > 0 And
             (TextBox20.Text <> "" Or (TextBox19.Text <> "" And TextBox21.Text <> "")) And ComboBox4.Text <> "" Then
-            emettifattura()
+            If Not emettifattura() Then Exit Sub
             MsgBox("Ordinazione emessa")
 
             ' Printing must come before cancellatutto, because richiedistampa counts the rows of
