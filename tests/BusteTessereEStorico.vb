@@ -6,14 +6,16 @@ Imports NUnit.Framework
 Public Class BusteTessereEStorico
 
     ' A new envelope from the client's card (BUSTA LAVORO): 120 for the frame, the left lens's box left
-    ' empty, a deposit of 50: the save schedules the collection reminder (120 is above 50).
+    ' empty, a deposit of 50: the save schedules the collection reminder (120 is above 50). Then in
+    ' Situazione Buste chosen, its deposit box emptied and modified: the deposit counts as none, so its
+    ' reminder stays open with the new deposit, and the change is logged.
     <Test>
-    Public Sub StampabustaPrezzoVuotoFissaIlPromemoria()
+    Public Sub StampabustaPrezzoVuotoFissaIlPromemoriaEAccontoVuotoLoAggiorna()
         PrezzoVuoto(False)
     End Sub
 
     <Test>
-    Public Sub zStampabustaPrezzoVuotoFissaIlPromemoria()
+    Public Sub zStampabustaPrezzoVuotoFissaIlPromemoriaEAccontoVuotoLoAggiorna()
         PrezzoVuoto(True)
     End Sub
 
@@ -23,31 +25,7 @@ Public Class BusteTessereEStorico
         Try
             EseguiSu(remoto, "INSERT INTO Anagrafica (RagioneSociale,Cognome,Nome,DataNascita) VALUES ('','Rossi','Maria','1970-05-01')")
             Busta(principale, remoto)
-            Assert.AreEqual({"Busta Salvata."}, messaggi.Where(Function(m) m.StartsWith("Busta")).ToArray(), String.Join(" / ", messaggi))
-        Finally
-            Esci(principale)
-        End Try
-        Assert.AreEqual("1", LeggiSu(remoto, "SELECT count(*) FROM Table08,Scadenzario WHERE CODICE='buste' AND Buste=Table08.ID AND Campo2='Acconto'"))
-    End Sub
-
-    ' The envelope of PrezzoVuoto, then in Situazione Buste chosen, its deposit box emptied and modified:
-    ' the deposit counts as none, so its reminder stays open with the new deposit, and the change is logged.
-    <Test>
-    Public Sub StampabustaAccontoVuotoAggiornaIlPromemoria()
-        AccontoVuoto(False)
-    End Sub
-
-    <Test>
-    Public Sub zStampabustaAccontoVuotoAggiornaIlPromemoria()
-        AccontoVuoto(True)
-    End Sub
-
-    Private Sub AccontoVuoto(ByVal remoto As Boolean)
-        Dim messaggi As New List(Of String)
-        Dim principale As Form = AccediSu(messaggi, remoto)
-        Try
-            EseguiSu(remoto, "INSERT INTO Anagrafica (RagioneSociale,Cognome,Nome,DataNascita) VALUES ('','Rossi','Maria','1970-05-01')")
-            Busta(principale, remoto)
+            Assert.AreEqual("1", LeggiSu(remoto, "SELECT count(*) FROM Table08,Scadenzario WHERE CODICE='buste' AND Buste=Table08.ID AND Campo2='Acconto'"))
             Premi(principale, "SituazioneBusteToolStripMenuItem")
             Dim buste As Form = Modulo(If(remoto, "z", "") & "Stampabusta")
             Attendi(Function() buste.Visible)
